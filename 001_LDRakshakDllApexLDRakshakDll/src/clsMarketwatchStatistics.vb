@@ -1,0 +1,229 @@
+Public NotInheritable Class clsMarketwatchStatistics
+    Inherits ApexClass
+
+    Private LoginId As String
+    Private Password As String
+    Private UpdateString As String
+    Private TradeDate As Date
+    Private NoOfRow As Integer
+
+    Private LocalOutPutDirector As String
+
+    Private Exchange As String
+
+    Private lastResult As DataTable = New DataTable
+
+    Private FileData2 As String = String.Empty
+    Private FileData3 As String = String.Empty
+    Private FileData4 As String = String.Empty
+
+    Private _dtFilteredData2 As DataTable
+    Private _dtFilteredData3 As DataTable
+    Private _dtFilteredData4 As DataTable
+
+    Public MarketwatchStatisticsErrorMessage As String = String.Empty
+    Public Function MarketwatchStatistics(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As Date, ByVal NoOfRow As Integer, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal Exchange As String, ByVal ComputerName As String) As DataSet
+
+        Try
+
+            Me.LoginId = LoginId
+            Me.Password = Password
+
+            Me.UpdateString = DataString.Split(Chr(40))(1)
+            Me.TradeDate = TransactionDate
+
+            Me.NoOfRow = NoOfRow
+
+            Me.LocalOutPutDirector = LocalOutPutDirectory
+
+            Me.Exchange = Exchange
+
+            If TryImportRecords(Me.LoginId, Me.Password, DataString, LocalOutPutDirector, CalledFrom, BranchCode, ComputerName) = True Then
+                Me.MarketwatchStatisticsErrorMessage = Me.ErrorMessage
+                Return Nothing
+
+            Else
+
+                Dim DataPart1Thread As System.Threading.Thread = New System.Threading.Thread(AddressOf DataPart1)
+                Dim DataPart2Thread As System.Threading.Thread = New System.Threading.Thread(AddressOf DataPart2)
+                Dim DataPart3Thread As System.Threading.Thread = New System.Threading.Thread(AddressOf DataPart3)
+
+                DataPart1Thread.Name = "DataPart1"
+                DataPart2Thread.Name = "DataPart2"
+                DataPart3Thread.Name = "DataPart3"
+
+                DataPart1Thread.Start()
+                DataPart2Thread.Start()
+                DataPart3Thread.Start()
+
+                Do
+                    'Threading End Condition Same For C2
+                    If (((DataPart1Thread.ThreadState = Threading.ThreadState.Stopped) Or (DataPart1Thread.ThreadState = Threading.ThreadState.Unstarted)) And ((DataPart2Thread.ThreadState = Threading.ThreadState.Stopped) Or (DataPart2Thread.ThreadState = Threading.ThreadState.Unstarted)) And ((DataPart3Thread.ThreadState = Threading.ThreadState.Stopped) Or (DataPart3Thread.ThreadState = Threading.ThreadState.Unstarted))) Then
+
+                        Exit Do
+                    End If
+                    If Trim(FileData2) <> "" Then
+                        Exit Do
+                    End If
+                    If Trim(FileData3) <> "" Then
+                        Exit Do
+                    End If
+                    If Trim(FileData4) <> "" Then
+                        Exit Do
+                    End If
+
+                    System.Threading.Thread.Sleep(200)
+
+                Loop
+                DataPart1Thread.Abort()
+                DataPart2Thread.Abort()
+                DataPart3Thread.Abort()
+
+                Dim FilePath As String = String.Empty
+                FilePath = FileData2 & " " & FileData3 & " " & FileData4
+                If Trim(FilePath) <> "" Then
+                    Me.MarketwatchStatisticsErrorMessage = "Error:" & FilePath
+                    Return Nothing
+                End If
+
+                Dim ResultDataSet As DataSet = New DataSet()
+
+                ResultDataSet.Tables.Add(_dtFilteredData2)
+                ResultDataSet.Tables.Add(_dtFilteredData3)
+                ResultDataSet.Tables.Add(_dtFilteredData4)
+
+                Me.MarketwatchStatisticsErrorMessage = "No Error!"
+                Return ResultDataSet
+
+            End If
+
+        Catch ex As Exception
+            Me.MarketwatchStatisticsErrorMessage = "Error:" & ex.Message
+            Return Nothing
+
+        End Try
+
+    End Function
+    Private Sub DataPart1()
+        Dim LineNumber As Integer = 0
+
+        Try
+
+            Dim CriteriaUpdateString As String
+
+            CriteriaUpdateString = "SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
+            CriteriaUpdateString = CriteriaUpdateString & "marketwatch WHERE marketwatch_exchange = '[Exchange]'"
+            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
+            If Trim(ClientId) <> "" Then
+                CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
+            End If
+            CriteriaUpdateString = CriteriaUpdateString & " UNION ALL SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
+            CriteriaUpdateString = CriteriaUpdateString & "marketwatch_history WHERE marketwatch_exchange = '[Exchange]'"
+            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
+            If Trim(ClientId) <> "" Then CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
+            CriteriaUpdateString = CriteriaUpdateString & " ORDER BY marketwatch_date DESC"
+            CriteriaUpdateString = CriteriaUpdateString & " LIMIT " & CStr(Me.NoOfRow) & " "
+
+            Dim Output As String = String.Empty
+
+            _dtFilteredData2 = getTableInfo(CriteriaUpdateString, LoginId, Password, UpdateString, Output)
+            If Mid(Output, 1, 9) <> "No Error!" Then
+                FileData2 = Mid(Output, 1)
+                Exit Sub
+            End If
+
+        Catch ex As Exception
+            If ex.StackTrace.Contains(":line") Then If Val(ex.StackTrace.LastIndexOf(":line")) > 0 Then LineNumber = CInt(LineNumber & Mid(ex.StackTrace, ex.StackTrace.LastIndexOf(":line") + 7))
+            FileData2 = "Error: " & ex.Message & " in " & System.Reflection.MethodBase.GetCurrentMethod().Name & " at line " & LineNumber
+
+        End Try
+    End Sub
+
+    Private Sub DataPart2()
+        Dim LineNumber As Integer = 0
+
+        Try
+
+            Dim CriteriaUpdateString As String
+
+            CriteriaUpdateString = "SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
+            CriteriaUpdateString = CriteriaUpdateString & "marketwatch WHERE marketwatch_exchange = '[Exchange]'"
+            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
+            If Trim(ClientId) <> "" Then
+                CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
+            End If
+            CriteriaUpdateString = CriteriaUpdateString & " UNION ALL SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
+            CriteriaUpdateString = CriteriaUpdateString & "marketwatch_history WHERE marketwatch_exchange = '[Exchange]'"
+            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
+            If Trim(ClientId) <> "" Then CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
+            CriteriaUpdateString = CriteriaUpdateString & " ORDER BY marketwatch_scrip_name DESC"
+            CriteriaUpdateString = CriteriaUpdateString & " LIMIT " & CStr(Me.NoOfRow) & " "
+
+            Dim Output As String = String.Empty
+
+            _dtFilteredData3 = getTableInfo(CriteriaUpdateString, LoginId, Password, UpdateString, Output)
+            If Mid(Output, 1, 9) <> "No Error!" Then
+                FileData3 = Mid(Output, 1)
+                Exit Sub
+            End If
+
+        Catch ex As Exception
+            If ex.StackTrace.Contains(":line") Then If Val(ex.StackTrace.LastIndexOf(":line")) > 0 Then LineNumber = CInt(LineNumber & Mid(ex.StackTrace, ex.StackTrace.LastIndexOf(":line") + 7))
+            FileData3 = "Error: " & ex.Message & " in " & System.Reflection.MethodBase.GetCurrentMethod().Name & " at line " & LineNumber
+
+        End Try
+    End Sub
+    Private Sub DataPart3()
+        Dim LineNumber As Integer = 0
+
+        Try
+
+            Dim CriteriaUpdateString As String = ""
+
+            CriteriaUpdateString = "SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
+            CriteriaUpdateString = CriteriaUpdateString & "marketwatch WHERE marketwatch_exchange = '[Exchange]'"
+            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
+            If Trim(ClientId) <> "" Then
+                CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
+            End If
+            CriteriaUpdateString = CriteriaUpdateString & " UNION ALL SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
+            CriteriaUpdateString = CriteriaUpdateString & "marketwatch_history WHERE marketwatch_exchange = '[Exchange]'"
+            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
+            If Trim(ClientId) <> "" Then CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
+            CriteriaUpdateString = CriteriaUpdateString & " ORDER BY marketwatch_scrip_name ASC"
+            CriteriaUpdateString = CriteriaUpdateString & " LIMIT " & CStr(Me.NoOfRow) & ""
+
+            Dim Output As String = String.Empty
+
+            _dtFilteredData4 = getTableInfo(CriteriaUpdateString, LoginId, Password, UpdateString, Output)
+            If Mid(Output, 1, 9) <> "No Error!" Then
+                FileData4 = Mid(Output, 1)
+                Exit Sub
+            End If
+
+        Catch ex As Exception
+            If ex.StackTrace.Contains(":line") Then If Val(ex.StackTrace.LastIndexOf(":line")) > 0 Then LineNumber = CInt(LineNumber & Mid(ex.StackTrace, ex.StackTrace.LastIndexOf(":line") + 7))
+            FileData4 = "Error: " & ex.Message & " in " & System.Reflection.MethodBase.GetCurrentMethod().Name & " at line " & LineNumber
+
+        End Try
+    End Sub
+
+End Class

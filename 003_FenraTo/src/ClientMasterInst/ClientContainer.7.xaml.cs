@@ -1,0 +1,33 @@
+using AppControls;
+using System.Windows;
+using DevExpress.Xpf.Docking;
+using DevExpress.Xpf.Docking.Base;
+
+namespace FenraTo.ClientMasterInst
+{
+    /// <summary>
+    /// Interaction logic for ClientContainer.xaml
+    /// </summary>
+
+    public partial class ClientContainer : AppControls.BaseControl, IBaseControl
+    {
+        private void MDIContainer_SelectedItemChanged(object sender, SelectedItemChangedEventArgs e)
+        {
+            // Only DocumentPanel tabs are handled; any other selected item, or none, does nothing.
+            DocumentPanel _docPanel = MDIContainer.SelectedItem as DocumentPanel;
+            if (_docPanel != null)
+            {
+                dynamic Control = _docPanel.Content;
+                // Matches on the content's ToString() text, which is the full type name unless
+                // that type overrides ToString; a renamed or moved screen class stops triggering
+                // the reload.
+                if (Control.ToString() == "LDMain.Master.BrokerageMaster.NormalBrokerage" || Control.ToString() == "LDMain.Master.BrokerageMaster.DeliveryBrokerage" || Control.ToString() == "LDMain.Master.ExtraChargesMaster.GlobalCharges" || Control.ToString() == "LDMain.Master.BrokerageMaster.TurnOverBrokerage" || Control.ToString() == "LDMain.Master.BrokerageMaster.CarryForwardBrokerage" || Control.ToString() == "LDMain.Master.SetupAccounts" || Control.ToString() == "LDMain.MISReports.ClientBrokerageSlabDetail")
+                {
+                    // Reloads the current client record so the newly shown tab displays fresh
+                    // data.
+                    getRecValue(0);
+                }
+            }
+        }
+    }
+}

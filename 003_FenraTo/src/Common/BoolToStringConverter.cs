@@ -1,0 +1,6 @@
+namespace FenraTo.Common
+{
+    public class BoolToStringConverter : AppControls.BoolToValueConverter<string>
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace FenraTo
+{
+    public partial class ContractPrintout
+    {
+    }
+}

@@ -1,0 +1,56 @@
+using System.IO;
+using System.Windows;
+using System.Windows.Controls;
+using LD.PanelHelper;
+using LD.QryHelper;
+using LD.Tables;
+using LD.Tables.ADO;
+using LD.Tables.ME;
+using LDAddon1;
+using LDAddon1.Report;
+using Microsoft.Win32;
+using FenraTo.QuanevoData.DpPool_Details;
+using AppControls;
+using DevExpress.Xpf.Editors;
+using DevExpress.Xpf.Grid;
+using LD.Model.AddonModules.Model1;
+using Model = LD.Model.AddonModules.Model1;
+using LDAddon1.Report.LDGrid;
+using LD.Tables.ADO.AddonModules;
+using LD.Tables.ADO.AddonModules.Table;
+
+namespace FenraTo.DayToDay.Demat_Stock_Transfer
+{
+    public partial class NBFCtoPOA : AppControls.BaseControl, AppControls.IBaseControl
+    {
+        /// <summary>
+        /// Two separate dialog results are kept, so the answer to a clear prompt never overwrites
+        /// the answer held in msg.
+        /// </summary>
+        AppControls.ErrorWindow.Result msg;
+        AppControls.ErrorWindow.Result clearmsg;
+        Uploader objUploader;
+        private CheckEdit chkallSelctn;
+        POAtoNBFCBeneficiary exporttab;
+        /// <summary>
+        /// The shortage, stock and permissible figures start as null, so a null here means no
+        /// figure has been set yet rather than zero.
+        /// </summary>
+        double? shortg = null;
+        double? stockg = null;
+        double? permissble = null;
+        /// <summary>
+        /// rowhandle and rowhandleg are kept as two separate row positions.
+        /// </summary>
+        private int rowhandle;
+
+        #region Basic
+        private string[] _Exchanges;
+        private string[] _Values;
+        #endregion
+
+        private string[] lcString;
+        private StreamReader sw;
+        private int rowhandleg;
+    }
+}

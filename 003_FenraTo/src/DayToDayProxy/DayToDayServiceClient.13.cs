@@ -1,0 +1,259 @@
+namespace FenraTo.DayToDayProxy {
+    
+    
+    public partial class DayToDayServiceClient {
+        
+        /// <summary>
+        /// Lock-free add used by every completion event below: Delegate.Combine builds a new
+        /// invocation list, and CompareExchange publishes it only if the field still holds the list
+        /// it was built from. If another thread changed the field in between, the loop retries with
+        /// the newer list, so concurrent subscriptions are never lost.
+        /// </summary>
+        private static void AddCompletedHandler<TArgs>(ref System.EventHandler<TArgs> handlerField, System.EventHandler<TArgs> value) {
+            System.EventHandler<TArgs> current = handlerField;
+            System.EventHandler<TArgs> original;
+            do {
+                original = current;
+                // Combine never mutates original; with a null field the result is just value, and
+                // adding a null value leaves the list unchanged.
+                System.EventHandler<TArgs> combined = (System.EventHandler<TArgs>)System.Delegate.Combine(original, value);
+                // CompareExchange returns the field's value before the attempt; it equals original
+                // only when the swap happened.
+                current = System.Threading.Interlocked.CompareExchange(ref handlerField, combined, original);
+            } while (!object.ReferenceEquals(current, original));
+        }
+        
+        /// <summary>
+        /// Mirror of AddCompletedHandler for unsubscription, with the same retry loop so a
+        /// concurrent add or remove is not overwritten by a stale list.
+        /// </summary>
+        private static void RemoveCompletedHandler<TArgs>(ref System.EventHandler<TArgs> handlerField, System.EventHandler<TArgs> value) {
+            System.EventHandler<TArgs> current = handlerField;
+            System.EventHandler<TArgs> original;
+            do {
+                original = current;
+                // Remove drops only the last matching occurrence of value, so a handler added
+                // twice needs two removals; removing a handler that is absent returns the list
+                // unchanged, and removing the only handler yields null.
+                System.EventHandler<TArgs> reduced = (System.EventHandler<TArgs>)System.Delegate.Remove(original, value);
+                current = System.Threading.Interlocked.CompareExchange(ref handlerField, reduced, original);
+            } while (!object.ReferenceEquals(current, original));
+        }
+        
+        /// <summary>
+        /// Each completion event stores its handlers in its own field, so subscribing to one
+        /// operation never affects another; the field named here must stay paired with this event
+        /// in both accessors, or handlers will be added to one list and removed from another.
+        /// </summary>
+        public event System.EventHandler<getMasterDtlsCompletedEventArgs> getMasterDtlsCompleted {
+            add {
+                AddCompletedHandler(ref this.abjr, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abjr, value);
+            }
+        }
+        
+        public event System.EventHandler<CompanyForExchange_BooktypeCompletedEventArgs> CompanyForExchange_BooktypeCompleted {
+            add {
+                AddCompletedHandler(ref this.abjs, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abjs, value);
+            }
+        }
+        
+        public event System.EventHandler<ClientNetRateDtlsCompletedEventArgs> ClientNetRateDtlsCompleted {
+            add {
+                AddCompletedHandler(ref this.abjt, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abjt, value);
+            }
+        }
+        
+        public event System.EventHandler<SaveManualTransEntryCompletedEventArgs> SaveManualTransEntryCompleted {
+            add {
+                AddCompletedHandler(ref this.abju, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abju, value);
+            }
+        }
+        
+        public event System.EventHandler<getMTCClientListCompletedEventArgs> getMTCClientListCompleted {
+            add {
+                AddCompletedHandler(ref this.abjv, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abjv, value);
+            }
+        }
+        
+        public event System.EventHandler<getCheckLockStatusCompletedEventArgs> getCheckLockStatusCompleted {
+            add {
+                AddCompletedHandler(ref this.abjw, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abjw, value);
+            }
+        }
+        
+        public event System.EventHandler<AutoPayVoucherDetailsCompletedEventArgs> AutoPayVoucherDetailsCompleted {
+            add {
+                AddCompletedHandler(ref this.abjx, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abjx, value);
+            }
+        }
+        
+        public event System.EventHandler<payautoCompletedEventArgs> payautoCompleted {
+            add {
+                AddCompletedHandler(ref this.abjy, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abjy, value);
+            }
+        }
+        
+        public event System.EventHandler<payautoSaveCompletedEventArgs> payautoSaveCompleted {
+            add {
+                AddCompletedHandler(ref this.abjz, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abjz, value);
+            }
+        }
+        
+        public event System.EventHandler<getExportBonusallocCompletedEventArgs> getExportBonusallocCompleted {
+            add {
+                AddCompletedHandler(ref this.abka, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abka, value);
+            }
+        }
+        
+        public event System.EventHandler<getdetforBonusallocCompletedEventArgs> getdetforBonusallocCompleted {
+            add {
+                AddCompletedHandler(ref this.abkb, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkb, value);
+            }
+        }
+        
+        public event System.EventHandler<getLiquidbeesCompletedEventArgs> getLiquidbeesCompleted {
+            add {
+                AddCompletedHandler(ref this.abkc, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkc, value);
+            }
+        }
+        
+        public event System.EventHandler<saveliquidbeesallocCompletedEventArgs> saveliquidbeesallocCompleted {
+            add {
+                AddCompletedHandler(ref this.abkd, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkd, value);
+            }
+        }
+        
+        public event System.EventHandler<checkisinCompletedEventArgs> checkisinCompleted {
+            add {
+                AddCompletedHandler(ref this.abke, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abke, value);
+            }
+        }
+        
+        public event System.EventHandler<getMasterdetforBonusallocCompletedEventArgs> getMasterdetforBonusallocCompleted {
+            add {
+                AddCompletedHandler(ref this.abkf, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkf, value);
+            }
+        }
+        
+        public event System.EventHandler<GetBankAccountCompletedEventArgs> GetBankAccountCompleted {
+            add {
+                AddCompletedHandler(ref this.abkg, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkg, value);
+            }
+        }
+        
+        public event System.EventHandler<GetReceiptRequestCompletedEventArgs> GetReceiptRequestCompleted {
+            add {
+                AddCompletedHandler(ref this.abkh, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkh, value);
+            }
+        }
+        
+        public event System.EventHandler<GetClientReceiptRequestDetailsCompletedEventArgs> GetClientReceiptRequestDetailsCompleted {
+            add {
+                AddCompletedHandler(ref this.abki, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abki, value);
+            }
+        }
+        
+        public event System.EventHandler<GetReceiptRequestInitialDataCompletedEventArgs> GetReceiptRequestInitialDataCompleted {
+            add {
+                AddCompletedHandler(ref this.abkj, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkj, value);
+            }
+        }
+        
+        public event System.EventHandler<SetReceiptRequestCompletedEventArgs> SetReceiptRequestCompleted {
+            add {
+                AddCompletedHandler(ref this.abkk, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkk, value);
+            }
+        }
+        
+        /// <summary>
+        /// Bulk update and bulk edit save carry no result payload, so they use the base
+        /// AsyncCompletedEventArgs, which still exposes Error, Cancelled and UserState.
+        /// </summary>
+        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> BulkUpdateCompleted {
+            add {
+                AddCompletedHandler(ref this.abkl, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkl, value);
+            }
+        }
+        
+        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> BulkEditSaveCompleted {
+            add {
+                AddCompletedHandler(ref this.abkm, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkm, value);
+            }
+        }
+        
+        public event System.EventHandler<getImageCompletedEventArgs> getImageCompleted {
+            add {
+                AddCompletedHandler(ref this.abkn, value);
+            }
+            remove {
+                RemoveCompletedHandler(ref this.abkn, value);
+            }
+        }
+    }
+}

@@ -1,0 +1,250 @@
+namespace FenraTo.DayToDayProxy {
+    
+    
+    public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<FenraTo.DayToDayProxy.DayToDayService>, FenraTo.DayToDayProxy.DayToDayService {
+        
+        /// <summary>
+        /// Each event is stored in its own private delegate field, so subscribers to one call's
+        /// completion never see another call's notice.
+        /// </summary>
+        public event System.EventHandler<MenuLevelCompletedEventArgs> MenuLevelCompleted {
+            add {
+                // Delegate += builds a new combined delegate. Adding the same handler twice means
+                // it runs twice per completion.
+                this.abdq += value;
+            }
+            remove {
+                // Delegate -= removes the last matching occurrence. Removing a handler that was
+                // never added, or null, leaves the list unchanged and does not throw.
+                this.abdq -= value;
+            }
+        }
+        
+        /// <summary>
+        /// The field stays null until the first handler is added and returns to null when the last
+        /// one is removed, so anything reading it must allow for null.
+        /// </summary>
+        public event System.EventHandler<GetFirmMasterCompletedEventArgs> GetFirmMasterCompleted {
+            add {
+                this.abdr += value;
+            }
+            remove {
+                this.abdr -= value;
+            }
+        }
+        
+        /// <summary>
+        /// The event name's casing is kept exactly as written, so subscribers must match it
+        /// verbatim.
+        /// </summary>
+        public event System.EventHandler<bentoclientDetailsCompletedEventArgs> bentoclientDetailsCompleted {
+            add {
+                this.abds += value;
+            }
+            remove {
+                this.abds -= value;
+            }
+        }
+        
+        public event System.EventHandler<beneficiarytoclientCompletedEventArgs> beneficiarytoclientCompleted {
+            add {
+                this.abdt += value;
+            }
+            remove {
+                this.abdt -= value;
+            }
+        }
+        
+        public event System.EventHandler<BentoClExpExclCompletedEventArgs> BentoClExpExclCompleted {
+            add {
+                this.abdu += value;
+            }
+            remove {
+                this.abdu -= value;
+            }
+        }
+        
+        public event System.EventHandler<bentoclimarginformulaCompletedEventArgs> bentoclimarginformulaCompleted {
+            add {
+                this.abdv += value;
+            }
+            remove {
+                this.abdv -= value;
+            }
+        }
+        
+        public event System.EventHandler<bentocliformulaCompletedEventArgs> bentocliformulaCompleted {
+            add {
+                this.abdw += value;
+            }
+            remove {
+                this.abdw -= value;
+            }
+        }
+        
+        public event System.EventHandler<bentocliinsertCompletedEventArgs> bentocliinsertCompleted {
+            add {
+                this.abdx += value;
+            }
+            remove {
+                this.abdx -= value;
+            }
+        }
+        
+        /// <summary>
+        /// These accessors take no lock. Adding and removing handlers for one event from several
+        /// threads at once can lose an update, because += and -= are a read followed by a write.
+        /// </summary>
+        public event System.EventHandler<AutobentransferCompletedEventArgs> AutobentransferCompleted {
+            add {
+                this.abdy += value;
+            }
+            remove {
+                this.abdy -= value;
+            }
+        }
+        
+        public event System.EventHandler<AutobenformulaCompletedEventArgs> AutobenformulaCompleted {
+            add {
+                this.abdz += value;
+            }
+            remove {
+                this.abdz -= value;
+            }
+        }
+        
+        /// <summary>
+        /// A screen that subscribes should unsubscribe when it closes. The client's field holds a
+        /// reference to the handler's target, which keeps that screen alive as long as the client
+        /// lives.
+        /// </summary>
+        public event System.EventHandler<SaveAutobentransferCompletedEventArgs> SaveAutobentransferCompleted {
+            add {
+                this.abea += value;
+            }
+            remove {
+                this.abea -= value;
+            }
+        }
+        
+        /// <summary>
+        /// This event is separate from getSettlementDetailsCompleted, so a handler on one does not
+        /// fire for the other.
+        /// </summary>
+        public event System.EventHandler<getSettlementCloseCompletedEventArgs> getSettlementCloseCompleted {
+            add {
+                this.abeb += value;
+            }
+            remove {
+                this.abeb -= value;
+            }
+        }
+        
+        public event System.EventHandler<getSettlementDetailsCompletedEventArgs> getSettlementDetailsCompleted {
+            add {
+                this.abec += value;
+            }
+            remove {
+                this.abec -= value;
+            }
+        }
+        
+        public event System.EventHandler<getLastChqNoWithDRCRCompletedEventArgs> getLastChqNoWithDRCRCompleted {
+            add {
+                this.abed += value;
+            }
+            remove {
+                this.abed -= value;
+            }
+        }
+        
+        public event System.EventHandler<CashBankPayDetailsCompletedEventArgs> CashBankPayDetailsCompleted {
+            add {
+                this.abee += value;
+            }
+            remove {
+                this.abee -= value;
+            }
+        }
+        
+        public event System.EventHandler<CashBankPaySearchCompletedEventArgs> CashBankPaySearchCompleted {
+            add {
+                this.abef += value;
+            }
+            remove {
+                this.abef -= value;
+            }
+        }
+        
+        public event System.EventHandler<getCashBankEditCompletedEventArgs> getCashBankEditCompleted {
+            add {
+                this.abeg += value;
+            }
+            remove {
+                this.abeg -= value;
+            }
+        }
+        
+        public event System.EventHandler<PersonalbalanceCompletedEventArgs> PersonalbalanceCompleted {
+            add {
+                this.abeh += value;
+            }
+            remove {
+                this.abeh -= value;
+            }
+        }
+        
+        /// <summary>
+        /// This event is separate from JournalProcedureCompleted, even though both carry voucher
+        /// procedure results.
+        /// </summary>
+        public event System.EventHandler<CashBankProcedureCompletedEventArgs> CashBankProcedureCompleted {
+            add {
+                this.abei += value;
+            }
+            remove {
+                this.abei -= value;
+            }
+        }
+        
+        public event System.EventHandler<JournalProcedureCompletedEventArgs> JournalProcedureCompleted {
+            add {
+                this.abej += value;
+            }
+            remove {
+                this.abej -= value;
+            }
+        }
+        
+        public event System.EventHandler<getJournalEditCompletedEventArgs> getJournalEditCompleted {
+            add {
+                this.abek += value;
+            }
+            remove {
+                this.abek -= value;
+            }
+        }
+        
+        public event System.EventHandler<fnVoucherClientValidateCompletedEventArgs> fnVoucherClientValidateCompleted {
+            add {
+                this.abel += value;
+            }
+            remove {
+                this.abel -= value;
+            }
+        }
+        
+        /// <summary>
+        /// This is the last completion event. Each event pairs with its own EventArgs type, so a
+        /// handler's signature must match that type exactly.
+        /// </summary>
+        public event System.EventHandler<showcashCompletedEventArgs> showcashCompleted {
+            add {
+                this.abem += value;
+            }
+            remove {
+                this.abem -= value;
+            }
+        }
+    }
+}

@@ -1,0 +1,23 @@
+using System;
+using System.ComponentModel;
+namespace FenraTo.DayToDayProxy {
+    /// <summary>
+    /// Result is the string reply of the delete. The getter does not check Error or Cancelled, so
+    /// check them first.
+    /// </summary>
+    public class PaymentCheckerMakerDeleteCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        private object[] results;
+        public string Result {
+            get {
+                return ((string)(this.results[0]));
+            }
+        }
+        /// <summary>
+        /// Slot 0 must be a string or null, or the cast throws.
+        /// </summary>
+        public PaymentCheckerMakerDeleteCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
+                base(error, cancelled, userState) {
+            this.results = results;
+        }
+    }
+}

@@ -1,0 +1,23 @@
+using System;
+using System.ComponentModel;
+namespace FenraTo.DayToDayProxy {
+    /// <summary>
+    /// Result is a string from slot 0. The getter does not check Error or Cancelled, so check them
+    /// before reading.
+    /// </summary>
+    public class SaveMannualRecoDetailsCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        private object[] results;
+        public string Result {
+            get {
+                return ((string)(this.results[0]));
+            }
+        }
+        /// <summary>
+        /// Slot 0 must be a string or null, or the cast throws.
+        /// </summary>
+        public SaveMannualRecoDetailsCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
+                base(error, cancelled, userState) {
+            this.results = results;
+        }
+    }
+}

@@ -1,0 +1,24 @@
+using LDMain.Model;
+using System;
+using System.ComponentModel;
+namespace FenraTo.DayToDayProxy {
+    /// <summary>
+    /// Holds the zipped default download reply. The getter does not check Error or Cancelled, so
+    /// check them before reading Result.
+    /// </summary>
+    public class getdefaultdownloadCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        private object[] results;
+        public clsZipFile Result {
+            get {
+                return ((clsZipFile)(this.results[0]));
+            }
+        }
+        /// <summary>
+        /// Slot 0 must be a clsZipFile or null.
+        /// </summary>
+        public getdefaultdownloadCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
+                base(error, cancelled, userState) {
+            this.results = results;
+        }
+    }
+}

@@ -1,0 +1,59 @@
+using System;
+using System.Windows.Data;
+using System.Windows.Markup;
+using System.Windows.Media;
+using DevExpress.Xpf.Core;
+
+namespace FenraTo
+{
+    public class FinancialZoomVoucherConverter : MarkupExtension, IValueConverter
+    {
+        public override object ProvideValue(IServiceProvider serviceProvider)
+        {
+            return this;
+        }
+
+        public object Convert(object value, Type targetType, object parameter, System.Globalization.CultureInfo culture)
+        {
+            SolidColorBrush a, b, c;
+            a = new SolidColorBrush(Color.FromArgb(255, 0, 255, 0));
+            b = new SolidColorBrush(Colors.White);
+            c = new SolidColorBrush(Colors.Black);
+
+            string[] paraval;
+
+            // Expects the same "number|code" format as the bank reconciliation converter, with the
+            // same failures on malformed input.
+            paraval = System.Convert.ToString(value).Split('|');
+
+            // Green background only when the first part is zero and the code begins with PY or RE.
+            if (System.Convert.ToInt32(paraval[0]) == 0 && (System.Convert.ToString(paraval[1]).Substring(0, 2) == "PY" || System.Convert.ToString(paraval[1]).Substring(0, 2) == "RE") && parameter != null && parameter.ToString() == "BackGr")
+            {
+                return a;
+            }
+            else if (parameter != null && parameter.ToString() == "ForGr")
+            {
+                // Dark theme: black text on highlighted rows, white on the rest. Other themes
+                // return the value unchanged.
+                if (ThemeManager.ApplicationThemeName == "Metropolis Dark")
+                {
+                    if (System.Convert.ToInt32(paraval[0]) == 0 && (System.Convert.ToString(paraval[1]).Substring(0, 2) == "PY" || System.Convert.ToString(paraval[1]).Substring(0, 2) == "RE"))
+                    {
+                        return c;
+                    }
+                    return b;
+                }
+            }
+            else
+            {
+                return value;
+            }
+            return value;
+        }
+
+        public object ConvertBack(object value, Type targetType, object parameter, System.Globalization.CultureInfo culture)
+        {
+            throw new NotImplementedException();
+        }
+    }
+}

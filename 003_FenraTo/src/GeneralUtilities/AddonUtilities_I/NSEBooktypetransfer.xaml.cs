@@ -1,0 +1,29 @@
+using AppControls;
+using DevExpress.Xpf.Controls;
+using DevExpress.Xpf.Grid;
+using DevExpress.Xpf.Grid.LookUp;
+using LD.Addon;
+using LD.Model;
+using LDAddon.bll;
+using SolvoRa.Report;
+using System;
+using System.Windows;
+using System.Windows.Controls;
+using LD.Core;
+using LD.GenerateReport;
+
+namespace FenraTo.GeneralUtilities.AddonUtilities_I
+{
+    public partial class NSEBooktypetransfer : BaseControl, IBaseControl
+    {
+        /// <summary>
+        /// Raised so listeners learn an upload has finished; carries the uploaded item in
+        /// UploadItemEventArgs.
+        /// </summary>
+        public event EventHandler<UploadItemEventArgs> UploadedSuccessfully;
+        /// <summary>
+        /// Starts at zero until a settlement is chosen.
+        /// </summary>
+        int lnsettlement = 0;
+    }
+}

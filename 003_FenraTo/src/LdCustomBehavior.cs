@@ -1,0 +1,121 @@
+using System;
+using System.ServiceModel.Description;
+using System.ServiceModel.Dispatcher;
+using System.ServiceModel.Channels;
+using System.ServiceModel;
+using Model;
+using System.Windows;
+using Serialization;
+
+namespace FenraTo
+{
+    public class LdCustomBehavior : IEndpointBehavior
+    {
+        #region IEndpointBehavior Members
+
+        public void AddBindingParameters(ServiceEndpoint endpoint, BindingParameterCollection bindingParameters)
+        {
+
+        }
+
+        public Model.modUser getModUser()
+        {
+            modUser loValues = new modUser()
+            {
+                UserName = ((App)Application.Current).gcUserid,
+                DataString = ((App)Application.Current).gcDataString,
+                Password = ((App)Application.Current).gcUserPass,
+                FirmNumber = ((App)Application.Current).gcFirmnumber,
+                FinancialYear = ((App)Application.Current).gcFinancialYear,
+                CINNumber = GlobalFunctions.CurrentCompany.CiNumber,
+                BranchID = GlobalFunctions.CurrentCompany.BranchId,
+                CompanyAddress1 = GlobalFunctions.CurrentCompany.address1,
+                CompanyAddress2 = GlobalFunctions.CurrentCompany.address2,
+                TelnoFen = GlobalFunctions.CurrentCompany.Telnofen,
+                CorrAddres1 = string.IsNullOrWhiteSpace(GlobalFunctions.CurrentCompany.CorrAddress1) ? " " : GlobalFunctions.CurrentCompany.CorrAddress1,
+                CorrAddress2 = string.IsNullOrWhiteSpace(GlobalFunctions.CurrentCompany.CorrAddress2) ? " " : GlobalFunctions.CurrentCompany.CorrAddress2,
+                FromEmailAddress = "",
+                FromEmailDisplayName = "",
+                cLoginComputer = ((App)Application.Current).cLoginComputer,
+                OleClass = GlobalFunctions.CurrentUser.OleClass,
+                gRptSetting = GlobalFunctions.CurrentCompany.gRptSetting,
+                Commodity = GlobalFunctions.CurrentCompany.Commodity,
+                lcLicVal = ((App)Application.Current).lcLicVal,
+                PANNumber = GlobalFunctions.CurrentCompany.PANNumber,
+                MyUri = ((App)Application.Current).Host.ToLower(),
+                IsNsdlAuthoriseUser = ((App)Application.Current).gcNsdlAuthoriseUser,
+                ShowRunDate = GlobalFunctions.CurrentCompany.ShowRunDate,
+                ShowRunTime = GlobalFunctions.CurrentCompany.ShowRunTime,
+                IgnoreDecimal = GlobalFunctions.CurrentCompany.IgnoreDecimal,
+                dLicencedt = GlobalFunctions.CurrentCompany.dLicencedt
+
+            };
+            return loValues;
+
+        }
+
+        public void ApplyClientBehavior(ServiceEndpoint endpoint, ClientRuntime clientRuntime)
+        {
+
+            clientRuntime.MessageInspectors.Add(new LdMessageInspector(getModUser()));
+        }
+
+        public void ApplyDispatchBehavior(ServiceEndpoint endpoint, EndpointDispatcher endpointDispatcher)
+        {
+
+        }
+
+        public void Validate(ServiceEndpoint endpoint)
+        {
+        }
+        #endregion
+    }
+    public class LdMessageInspector : IClientMessageInspector
+    {
+        #region CustomerTokenProvider
+
+        private Model.modUser mCurrUser = null;
+        public Model.modUser CurrUserObj
+        {
+            get
+            {
+                if (mCurrUser == null)
+                {
+                    throw new Exception("Cannnot make a Server Request.Please pass valid UserTokens");
+                }
+                return mCurrUser;
+            }
+            set
+            {
+                mCurrUser = value;
+            }
+        }
+
+        #endregion
+
+        public LdMessageInspector(Model.modUser vCurrUserObj)
+        {
+            CurrUserObj = vCurrUserObj;
+        }
+
+        #region IClientMessageInspector Members
+
+        public void AfterReceiveReply(ref System.ServiceModel.Channels.Message reply, object correlationState)
+        {
+
+        }
+        public object BeforeSendRequest(ref System.ServiceModel.Channels.Message request, System.ServiceModel.IClientChannel channel)
+        {
+
+            ListContainer loListContainer = new ListContainer();
+            loListContainer.ListItem = Server.Serialize(mCurrUser);
+            MessageHeader loHeader = MessageHeader.CreateHeader("Identity", "SolvoRa", loListContainer);
+            request.Headers.Add(loHeader);
+
+            return null;
+        }
+        #endregion
+
+    }
+
+}

@@ -1,0 +1,244 @@
+using AppControls;
+using DevExpress.Printing.Core;
+using DevExpress.Xpf.Controls;
+using DevExpress.Xpf.Core;
+using DevExpress.Xpf.Editors;
+using DevExpress.Xpf.Grid;
+using DevExpress.Xpf.LayoutControl;
+using TalteTra.Masters;
+using LDAddon.BLL.BLHelper;
+using FenraTo.MainReport;
+using FenraTo.MainReport.TransactionBook;
+using Model;
+using Model.Order;
+using System;
+using System.Runtime.CompilerServices;
+using System.Windows;
+namespace FenraTo.MainReport.TransactionBook
+{
+	public partial class TransactionBook : BaseControl
+	{
+		/// <summary>
+		/// Being protected internal, this field can be reassigned by any subclass or by code in the
+		/// same assembly, so no method should assume it keeps the value it was first given.
+		/// </summary>
+		protected internal NotionalPrfLossFilterCriteria objNotPrfLossFilterCriteria;
+
+		private bool SortingFlag;
+
+		private bool FormatComboFlag;
+
+		/// <summary>
+		/// These control fields are null until InitializeComponent has connected the named XAML
+		/// elements, so no code may touch them before that call.
+		/// </summary>
+		internal LayoutControl LayoutRoot;
+		internal LayoutGroup layoutGroup1;
+		internal LayoutItem lblIgnoreDate;
+		internal CheckEdit chkIgnoreDt;
+		internal LayoutItem lblTransDate;
+		internal DateEdit dtTransaction;
+		internal LayoutItem lblInclDp;
+		internal CheckEdit chkInclDp;
+		internal LayoutItem lblInclIntlDp;
+		internal CheckEdit chkInclIntlDp;
+		internal LayoutItem lblPSNBrk;
+		internal CheckEdit chkPSNBrk;
+		internal LayoutItem lblToTransDate;
+		internal DateEdit dtToTransaction;
+		internal LayoutItem lkpPledgeTyp;
+		internal ComboBoxEdit cbPledgeType;
+		internal LayoutItem lkpRecordType;
+		internal ComboBoxEdit cbRecordType;
+		internal LayoutItem lblExchangeBooktype;
+		internal MyLookUp cboExchangeBooktype;
+		internal LayoutItem lblIgnoreOp;
+		internal CheckEdit chkIgnoreOp;
+		internal LayoutItem lblstatus;
+		internal ComboBoxEdit cbstatus;
+		internal LayoutItem lblentrydt;
+		internal DateEdit dtEntrydate;
+		internal LayoutItem lblselling;
+		internal CheckEdit chkaddselling;
+		internal LayoutItem lblIgnoreLAS;
+		internal CheckEdit chkIgnoreLAS;
+		internal LayoutItem lblIgnoreNRI;
+		internal CheckEdit chkIgnoreNRI;
+		internal LayoutItem lblIgnoreSEBI;
+		internal CheckEdit chkIgnoreSEBI;
+		internal LayoutItem lytSelection;
+		internal ComboBoxEdit cboSelection;
+		internal LayoutItem lytChkSlide;
+		internal ListBoxEdit chkIsFuClExcp;
+		internal LayoutItem lblFirmnumber;
+		internal ComboBoxEdit ccboFirmnumber;
+		internal LayoutItem lytChkDel;
+		internal CheckEdit chkDel;
+		internal LayoutItem lytCustodian;
+		internal CheckEdit chkIncCustodian;
+		internal LayoutItem lytNewFormat;
+		internal CheckEdit chkNewFormat;
+		internal LayoutItem lytSumm;
+		internal CheckEdit chkSummFile;
+		internal LayoutItem lytExclPro;
+		internal CheckEdit chkExclpro;
+		internal LayoutItem lytInclFdrEpn;
+		internal CheckEdit chkInclFDREPN;
+		internal LayoutItem lytOnly;
+		internal CheckEdit chkOnlyComm;
+		internal LayoutItem lytGrossDrCr;
+		internal CheckEdit chkGrossDrCr;
+		internal LayoutItem lblExchOp;
+		internal ComboBoxEdit ccboExchOp;
+		internal LayoutItem lblExchOpApi;
+		internal ComboBoxEdit ccboExchOpApi;
+		internal LayoutItem lytfile;
+		internal ButtonEdit ctxtFile;
+		internal LayoutItem lymarketrate;
+		internal TextEdit txtMarketrate;
+		internal LayoutItem lblEndDate;
+		internal DateEdit dtEndDate;
+		internal LayoutItem lytMarkSettle;
+		internal ComboBoxEdit cboMark;
+		internal LayoutItem lbldtStart;
+		internal DateEdit dtStart;
+		internal LayoutItem lbldtEnd;
+		internal DateEdit dtEnd;
+		internal LayoutItem lblOrderDataBy;
+		internal ComboBoxEdit ccboOrderDataBy;
+		internal LayoutItem layoutSegment;
+		internal ComboBoxEdit cboSegment;
+		internal LayoutItem layoutTrTyp;
+		internal ComboBoxEdit cboTransType;
+		internal LayoutItem lbldp28file;
+		internal CheckEdit chkdp28file;
+		internal LayoutItem layCatType;
+		internal ComboBoxEdit cboCatType;
+		internal LayoutItem lytTokenFrom;
+		internal TextEdit ntxtTokenfrom;
+		internal LayoutItem lytTokenTo;
+		internal TextEdit ntxtTokento;
+		internal LayoutItem lytStatus;
+		internal ComboBoxEdit ccboStatus;
+		internal LayoutItem lytClientCode;
+		internal ButtonEdit ctxtClientCode;
+		internal ButtonInfo csClientCode;
+		internal LayoutItem lytClientName;
+		internal TextEdit ctxtClientName;
+		internal LayoutItem layoutchk;
+		internal CheckEdit chkIncomplete;
+		internal LayoutItem lblPayoutExdt;
+		internal DateEdit dtpayout;
+		internal LayoutItem lytAutoalo;
+		internal ComboBoxEdit cboAutoall;
+		internal LayoutItem lytInt1;
+		internal SpinEdit spnInterest1;
+		internal LayoutItem lytInt2;
+		internal SpinEdit spnInterest2;
+		internal LayoutItem lytInt3;
+		internal SpinEdit spnInterest3;
+		internal LayoutItem lytPP;
+		internal CheckEdit chkPP;
+		internal LayoutItem lytScipCode;
+		internal ButtonEdit ctxtScripCode;
+		internal ButtonInfo csScripCode;
+		internal LayoutItem lytScipName;
+		internal TextEdit ctxtScripName;
+		internal LayoutItem layoutItem6;
+		internal ActionControl BtnBasic;
+		internal LayoutItem layoutFlip;
+		internal TimeFlipper myFlipper;
+		internal LayoutGroup lytgProduct;
+		internal LayoutItem lblProduct;
+		internal ComboBoxEdit cboProduct;
+		internal LayoutItem lblProductCr;
+		internal CheckEdit chkOnlyProdCr;
+		internal LayoutGroup lytgSqOffSettlement;
+		internal LayoutItem lblTransactionDt;
+		internal DateEdit dtxtTransactionDate;
+		internal MyButtonEdit dateBtn2;
+		internal LayoutItem lblExchBooktype;
+		internal MyLookUp cboExchangeBooktype2;
+		internal LayoutItem lblSquareOffExch;
+		internal MyLookUp cboSquareOffExch;
+		internal LayoutGroup lyJV;
+		internal CheckEdit chkJV;
+		internal MyLookUp cboSeriesCode;
+		internal LayoutItem lyiNarration;
+		internal MyLookUp cboNarration;
+		internal LayoutItem lytCrAc;
+		internal ButtonEdit ctxtCrClientCode;
+		internal ButtonInfo csCrClientCode;
+		internal LayoutGroup lytSebiBrok;
+		internal GridControl grdSebiBrok;
+		internal EvraNex tblSebibrok;
+		internal LayoutGroup lytGrpTrans;
+		internal LayoutGroup lyGridCircular;
+		internal GridControl grdCircular;
+		internal GridColumn gridDocDate;
+		internal GridColumn gridDocDesc;
+		internal GridColumn gridDocPath;
+		internal GridColumn gridColumn24;
+		internal EvraNex tblCircular;
+		internal LayoutGroup lyGridResearch;
+		internal GridControl grdResearch;
+		internal GridColumn grid1;
+		internal GridColumn grid2;
+		internal GridColumn grid3;
+		internal GridColumn grid4;
+		internal GridColumn grid5;
+		internal GridColumn grid6;
+		internal GridColumn grid7;
+		internal GridColumn grid8;
+		internal GridColumn grid9;
+		internal GridColumn grid10;
+		internal GridColumn grid11;
+		internal GridColumn grid12;
+		internal GridColumn grid13;
+		internal GridColumn grid14;
+		internal GridColumn grid15;
+		internal GridColumn grid16;
+		internal GridColumn grid17;
+		internal GridColumn grid18;
+		internal GridColumn grid19;
+		internal GridColumn grid20;
+		internal GridColumn gridColumnresearch;
+		internal EvraNex tblResearch;
+		internal LayoutGroup lyGrid1;
+		internal GridControl grdTrnBook;
+		internal EvraNex tblTrnBook;
+		internal LayoutGroup lyGrid2;
+		internal GridControl grdZoom;
+		internal EvraNex tblZoom;
+		internal GridControl grdZoom1;
+		internal EvraNex tblZoom1;
+		internal LayoutGroup lyGrid3;
+		internal GridControl grdPledBrk;
+		internal EvraNex vwPledBrk;
+		internal LayoutGroup lytCashTrp;
+		internal GridControl grdCashTrp1;
+		internal EvraNex tblCashTrp1;
+		internal GridControl grdCashTrp2;
+		internal EvraNex tblCashTrp2;
+		internal LayoutGroup layoutgroup3;
+		internal LayoutGroup lytGrpTransaction;
+		internal DXTabControl MainTabCtrl;
+		internal DXTabItem tabTrn;
+		internal LayoutGroup layoutgroup2;
+		internal GridControl grdFlushOutClient;
+		internal EvraNex tblFlushOutClient;
+		internal DXTabItem tbiStockRelease;
+		internal GridControl grdSebiClientStockReport;
+		internal EvraNex tblSebiClientStockReport;
+		internal DXTabItem tbiFinanceRelease;
+		internal GridControl grdSebiClientFinanceReport;
+		internal EvraNex tblSebiClientFinanceReport;
+
+		/// <summary>
+		/// Stays null until a handler subscribes, so check it for null before raising it. Adding
+		/// and removing handlers on a field-like event is thread-safe, but raising it is not
+		/// synchronised with that.
+		/// </summary>
+		public event EventHandler<UploadItemEventArgs> UploadedSuccessfully;
+	}
+}

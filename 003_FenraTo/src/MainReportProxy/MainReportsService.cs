@@ -1,0 +1,645 @@
+namespace FenraTo.MainReportProxy
+{
+    using System;
+    using System.CodeDom.Compiler;
+    using System.Collections.Generic;
+    using System.Diagnostics;
+    using System.ServiceModel;
+    using Model;
+
+    [GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
+    [ServiceContractAttribute(ConfigurationName="MainReportsService")]
+    public interface MainReportsService
+    {
+        [OperationContractAttribute(Action="MainReportsService/UpdateProcessCashbankLog", ReplyAction="MainReportsService/UpdateProcessCashbankLogResponse")]
+        string UpdateProcessCashbankLog(out string FilePath, List<GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, List<getSeriesmaster> PickupSearies);
+
+        [OperationContractAttribute(Action="MainReportsService/getCashBankLOGReport", ReplyAction="MainReportsService/getCashBankLOGReportResponse")]
+        clsZipFile getCashBankLOGReport(out string p_OutputType, string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear);
+
+        [OperationContractAttribute(Action="MainReportsService/getJournalRegister", ReplyAction="MainReportsService/getJournalRegisterResponse")]
+        clsZipFile getJournalRegister(string tcOptionType, out System.Collections.Generic.List<string> RoleButton);
+
+        [OperationContractAttribute(Action="MainReportsService/getJVSeries", ReplyAction="MainReportsService/getJVSeriesResponse")]
+        clsZipFile getJVSeries(string tcMainstring);
+
+        [OperationContractAttribute(Action="MainReportsService/getJournalvoucherRefresh", ReplyAction="MainReportsService/getJournalvoucherRefreshResponse")]
+        clsZipFile getJournalvoucherRefresh(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, string PreFinancialYear);
+
+        [OperationContractAttribute(Action="MainReportsService/getDosReportJournalvoucher", ReplyAction="MainReportsService/getDosReportJournalvoucherResponse")]
+        clsZipFile getDosReportJournalvoucher(out string p_OutputType, string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear);
+
+        [OperationContractAttribute(Action="MainReportsService/getCashBankChkrMakerDeatils", ReplyAction="MainReportsService/getCashBankChkrMakerDeatilsResponse")]
+        clsZipFile getCashBankChkrMakerDeatils();
+
+        [OperationContractAttribute(Action="MainReportsService/getCashbankcheckermakerRefresh", ReplyAction="MainReportsService/getCashbankcheckermakerRefreshResponse")]
+        clsZipFile getCashbankcheckermakerRefresh(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear);
+
+        [OperationContractAttribute(Action="MainReportsService/getDosCashbankcheckermaker", ReplyAction="MainReportsService/getDosCashbankcheckermakerResponse")]
+        clsZipFile getDosCashbankcheckermaker(out string p_OutputType, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnFileType, int tncopies, string tcfilename, string tcVouchertyp, string PreFinancialYear);
+
+        [OperationContractAttribute(Action="MainReportsService/ImportDPCDetails", ReplyAction="MainReportsService/ImportDPCDetailsResponse")]
+        string ImportDPCDetails(out Model.clsZipFile BadFile, string tcFilename, string tcOptionName, string tcExch, System.DateTime tdDateTime, string tcMainFileName);
+
+        [OperationContractAttribute(Action="MainReportsService/ClientWiseDPCDetails", ReplyAction="MainReportsService/ClientWiseDPCDetailsResponse")]
+        clsZipFile ClientWiseDPCDetails(out string cFileName, out string CsvFileName, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, int tnCreditInterest, int tnExcludefo, int tnSetoff, string tcExchangecode, int tnIncludemargin, int tnChargeabove);
+
+        [OperationContractAttribute(Action="MainReportsService/getClientList", ReplyAction="MainReportsService/getClientListResponse")]
+        clsZipFile getClientList();
+
+        [OperationContractAttribute(Action="MainReportsService/JvParamList", ReplyAction="MainReportsService/JvParamListResponse")]
+        string JvParamList(out Model.clsZipFile SaveFile, Model.JvImportparam vJvImportparam);
+
+        [OperationContractAttribute(Action="MainReportsService/getNCDClientBen", ReplyAction="MainReportsService/getNCDClientBenResponse")]
+        clsZipFile getNCDClientBen();
+
+        [OperationContractAttribute(Action="MainReportsService/ImportMarginStatement", ReplyAction="MainReportsService/ImportMarginStatementResponse")]
+        string ImportMarginStatement(string tcFilename, string tcOptionName, System.DateTime tdTransactionDate, System.Collections.Generic.List<GetMarRiskMonitor> lstMarginOption, string tdBenDPID, string strSegment, string strExchange, int iIsMutual, string lcmainfilename);
+
+        [OperationContractAttribute(Action="MainReportsService/getNotionalProfitLossSummary", ReplyAction="MainReportsService/getNotionalProfitLossSummaryResponse")]
+        clsZipFile getNotionalProfitLossSummary(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter);
+    }
+
+    [DebuggerStepThroughAttribute()]
+    [GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
+    public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService
+    {
+        public event UpdateProcessCashbankLogCompletedEventHandler UpdateProcessCashbankLogCompleted;
+
+        public event getCashBankLOGReportCompletedEventHandler getCashBankLOGReportCompleted;
+
+        public event getJournalRegisterCompletedEventHandler getJournalRegisterCompleted;
+
+        public event getJVSeriesCompletedEventHandler getJVSeriesCompleted;
+
+        public event getJournalvoucherRefreshCompletedEventHandler getJournalvoucherRefreshCompleted;
+
+        public event getDosReportJournalvoucherCompletedEventHandler getDosReportJournalvoucherCompleted;
+
+        public event getCashBankChkrMakerDeatilsCompletedEventHandler getCashBankChkrMakerDeatilsCompleted;
+
+        public event getCashbankcheckermakerRefreshCompletedEventHandler getCashbankcheckermakerRefreshCompleted;
+
+        public event getDosCashbankcheckermakerCompletedEventHandler getDosCashbankcheckermakerCompleted;
+
+        public event ImportDPCDetailsCompletedEventHandler ImportDPCDetailsCompleted;
+
+        public event ClientWiseDPCDetailsCompletedEventHandler ClientWiseDPCDetailsCompleted;
+
+        public event getClientListCompletedEventHandler getClientListCompleted;
+
+        public event JvParamListCompletedEventHandler JvParamListCompleted;
+
+        public event getNCDClientBenCompletedEventHandler getNCDClientBenCompleted;
+
+        public event ImportMarginStatementCompletedEventHandler ImportMarginStatementCompleted;
+
+        public event getNotionalProfitLossSummaryCompletedEventHandler getNotionalProfitLossSummaryCompleted;
+
+        public void UpdateProcessCashbankLogAsync(List<GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, List<getSeriesmaster> PickupSearies, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                string mResult = null;
+                string LcFileNamePath = string.Empty;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllCashBankLOGreg(this.CurrentUserObj).UpdateProcessCashbankLog(selectItem, BancrecoYN, nchkEntNarr, loNarration1, loNarration2, loNarration3, loNarration4, NPRODUCTCODE, PickupSearies, ref LcFileNamePath);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.UpdateProcessCashbankLog(out LcFileNamePath, selectItem, BancrecoYN, nchkEntNarr, loNarration1, loNarration2, loNarration3, loNarration4, NPRODUCTCODE, PickupSearies);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.UpdateProcessCashbankLogCompleted != null))
+                    {
+                        this.UpdateProcessCashbankLogCompleted(this, new UpdateProcessCashbankLogCompletedEventArgs(new object[] {
+                                mResult,
+                                LcFileNamePath}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getCashBankLOGReportAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllCashBankLOGreg(this.CurrentUserObj).getCashBankLOGReport(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref p_OutputType);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getCashBankLOGReport(out p_OutputType, tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getCashBankLOGReportCompleted != null))
+                    {
+                        this.getCashBankLOGReportCompleted(this, new getCashBankLOGReportCompletedEventArgs(new object[] {
+                                mResult,
+                                p_OutputType}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getJournalRegisterAsync(string tcOptionType, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getJournalRegister(tcOptionType, ref this.RoleButtonArrey);
+                        this.RoleButton = new System.Collections.Generic.List<string>();
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getJournalRegister(tcOptionType, out this.RoleButton);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getJournalRegisterCompleted != null))
+                    {
+                        this.getJournalRegisterCompleted(this, new getJournalRegisterCompletedEventArgs(new object[] {
+                                mResult,
+                                this.RoleButton}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getJVSeriesAsync(string tcMainstring, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getJVSeries(tcMainstring);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getJVSeries(tcMainstring);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getJVSeriesCompleted != null))
+                    {
+                        this.getJVSeriesCompleted(this, new getJVSeriesCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getJournalvoucherRefreshAsync(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, string PreFinancialYear, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getJournalvoucherRefresh(tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, PreFinancialYear);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getJournalvoucherRefresh(tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, PreFinancialYear);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getJournalvoucherRefreshCompleted != null))
+                    {
+                        this.getJournalvoucherRefreshCompleted(this, new getJournalvoucherRefreshCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getDosReportJournalvoucherAsync(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getDosReportJournalvoucher(tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref p_OutputType);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getDosReportJournalvoucher(out p_OutputType, tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getDosReportJournalvoucherCompleted != null))
+                    {
+                        this.getDosReportJournalvoucherCompleted(this, new getDosReportJournalvoucherCompletedEventArgs(new object[] {
+                                mResult,
+                                p_OutputType}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getCashBankChkrMakerDeatilsAsync(object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllCashBankChkrMaker(this.CurrentUserObj).getCashBankChkrMakerDeatils();
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getCashBankChkrMakerDeatils();
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getCashBankChkrMakerDeatilsCompleted != null))
+                    {
+                        this.getCashBankChkrMakerDeatilsCompleted(this, new getCashBankChkrMakerDeatilsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getCashbankcheckermakerRefreshAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllCashBankChkrMaker(this.CurrentUserObj).getCashbankcheckermakerRefresh(tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, PreFinancialYear);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getCashbankcheckermakerRefresh(tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, PreFinancialYear);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getCashbankcheckermakerRefreshCompleted != null))
+                    {
+                        this.getCashbankcheckermakerRefreshCompleted(this, new getCashbankcheckermakerRefreshCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getDosCashbankcheckermakerAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnFileType, int tncopies, string tcfilename, string tcVouchertyp, string PreFinancialYear, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllCashBankChkrMaker(this.CurrentUserObj).getDosCashbankcheckermaker(tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnFileType, tncopies, tcfilename, tcVouchertyp, PreFinancialYear, ref p_OutputType);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getDosCashbankcheckermaker(out p_OutputType, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnFileType, tncopies, tcfilename, tcVouchertyp, PreFinancialYear);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getDosCashbankcheckermakerCompleted != null))
+                    {
+                        this.getDosCashbankcheckermakerCompleted(this, new getDosCashbankcheckermakerCompletedEventArgs(new object[] {
+                                mResult,
+                                p_OutputType}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void ImportDPCDetailsAsync(string tcFilename, string tcOptionName, string tcExch, System.DateTime tdDateTime, string tcMainFileName, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                string mResult = null;
+                Model.clsZipFile BadFile = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllImportDPCDetails(this.CurrentUserObj).GetImportDPCDetails(tcFilename, tcOptionName, tcExch, tdDateTime, ref BadFile, tcMainFileName);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.ImportDPCDetails(out BadFile, tcFilename, tcOptionName, tcExch, tdDateTime, tcMainFileName);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.ImportDPCDetailsCompleted != null))
+                    {
+                        this.ImportDPCDetailsCompleted(this, new ImportDPCDetailsCompletedEventArgs(new object[] {
+                                mResult,
+                                BadFile}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void ClientWiseDPCDetailsAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, int tnCreditInterest, int tnExcludefo, int tnSetoff, string tcExchangecode, int tnIncludemargin, int tnChargeabove, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string cFileName = string.Empty;
+                string CsvFileName = string.Empty;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllClientWiseDPCSummary(this.CurrentUserObj).ClientDPCSummary(tdStartdate, tdEnddate, tnDatasessionid, tnCreditInterest, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tnChargeabove, ref cFileName, ref CsvFileName);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.ClientWiseDPCDetails(out cFileName, out CsvFileName, tdStartdate, tdEnddate, tnDatasessionid, tnCreditInterest, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tnChargeabove);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.ClientWiseDPCDetailsCompleted != null))
+                    {
+                        this.ClientWiseDPCDetailsCompleted(this, new ClientWiseDPCDetailsCompletedEventArgs(new object[] {
+                                mResult,
+                                cFileName,
+                                CsvFileName}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getClientListAsync(object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllClientWiseDPCSummary(this.CurrentUserObj).getClientList();
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getClientList();
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getClientListCompleted != null))
+                    {
+                        this.getClientListCompleted(this, new getClientListCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void JvParamListAsync(Model.JvImportparam vJvImportparam, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                string mResult = null;
+                Model.clsZipFile SaveFile = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllClientWiseDPCSummary(this.CurrentUserObj).ImportJvProcess(vJvImportparam, ref SaveFile);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.JvParamList(out SaveFile, vJvImportparam);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.JvParamListCompleted != null))
+                    {
+                        this.JvParamListCompleted(this, new JvParamListCompletedEventArgs(new object[] {
+                                mResult,
+                                SaveFile}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getNCDClientBenAsync(object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.BLLNCDClientBen(this.CurrentUserObj).getNCDClientBen();
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getNCDClientBen();
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getNCDClientBenCompleted != null))
+                    {
+                        this.getNCDClientBenCompleted(this, new getNCDClientBenCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void ImportMarginStatementAsync(string tcFilename, string tcOptionName, System.DateTime tdTransactionDate, System.Collections.Generic.List<Model.GetMarRiskMonitor> lstMarginOption, string tdBenDPID, string strSegment, string strExchange, int iIsMutual, string lcmainfilename, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                string mResult = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).GetImportMarginStatement(tcFilename, tcOptionName, tdTransactionDate, lstMarginOption, tdBenDPID, strSegment, strExchange, iIsMutual, lcmainfilename);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.ImportMarginStatement(tcFilename, tcOptionName, tdTransactionDate, lstMarginOption, tdBenDPID, strSegment, strExchange, iIsMutual, lcmainfilename);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.ImportMarginStatementCompleted != null))
+                    {
+                        this.ImportMarginStatementCompleted(this, new ImportMarginStatementCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getNotionalProfitLossSummaryAsync(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, object userState)
+        {
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
+            {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try
+                {
+                    if (this.TwoTier)
+                    {
+                        mResult = new BLL.bllNotionalProfitLossSummary(this.CurrentUserObj).getNotionalProfitLossSummary(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter);
+                    }
+                    else
+                    {
+                        MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
+                        mResult = client.getNotionalProfitLossSummary(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter);
+                    }
+                }
+                catch (System.Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
+                {
+                    if ((this.getNotionalProfitLossSummaryCompleted != null))
+                    {
+                        this.getNotionalProfitLossSummaryCompleted(this, new getNotionalProfitLossSummaryCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+    }
+}

@@ -1,0 +1,121 @@
+namespace FenraTo.MainReportProxy {
+    
+    
+    public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<FenraTo.MainReportProxy.MainReportsService>, FenraTo.MainReportProxy.MainReportsService {
+        /// <summary>
+        /// Each Completed event stores its handlers in its own private delegate field, so
+        /// subscribing to one report never fires another report's handlers. Removing a handler that
+        /// was never added leaves the field unchanged, and once the last handler is removed the
+        /// field is null again.
+        /// </summary>
+        public event System.EventHandler<getImportedPOAStkCompletedEventArgs> getImportedPOAStkCompleted {
+            // A plain += on the field is not atomic, so two threads subscribing at the same moment
+            // can lose one of the handlers. Subscribe from a single thread, such as the WPF UI
+            // thread.
+            add { abvo += value; }
+            remove { abvo -= value; }
+        }
+        /// <summary>
+        /// All the events below follow the same add/remove pattern, each over its own field. When
+        /// adding a new event, give it a field of its own, because sharing a field would merge the
+        /// handler lists of two reports.
+        /// </summary>
+        public event System.EventHandler<getDematRequestRegisterCompletedEventArgs> getDematRequestRegisterCompleted {
+            add { abvp += value; }
+            remove { abvp -= value; }
+        }
+        public event System.EventHandler<getDosPledgeRegisterCompletedEventArgs> getDosPledgeRegisterCompleted {
+            add { abvq += value; }
+            remove { abvq -= value; }
+        }
+        public event System.EventHandler<getDosNBFCRegisterCompletedEventArgs> getDosNBFCRegisterCompleted {
+            add { abvr += value; }
+            remove { abvr -= value; }
+        }
+        public event System.EventHandler<getDosNotionalRegisterCompletedEventArgs> getDosNotionalRegisterCompleted {
+            add { abvs += value; }
+            remove { abvs -= value; }
+        }
+        /// <summary>
+        /// SaveDematReqRegisterCompleted sits among the read events but uses the same pattern.
+        /// Handlers for it receive the save's completion through
+        /// SaveDematReqRegisterCompletedEventArgs.
+        /// </summary>
+        public event System.EventHandler<SaveDematReqRegisterCompletedEventArgs> SaveDematReqRegisterCompleted {
+            add { abvt += value; }
+            remove { abvt -= value; }
+        }
+        public event System.EventHandler<getScheduleCompletedEventArgs> getScheduleCompleted {
+            add { abvu += value; }
+            remove { abvu -= value; }
+        }
+        public event System.EventHandler<getBalanceSheetCompletedEventArgs> getBalanceSheetCompleted {
+            add { abvv += value; }
+            remove { abvv -= value; }
+        }
+        public event System.EventHandler<getProfitlossCompletedEventArgs> getProfitlossCompleted {
+            add { abvw += value; }
+            remove { abvw -= value; }
+        }
+        public event System.EventHandler<getSttClientSearchCompletedEventArgs> getSttClientSearchCompleted {
+            add { abvx += value; }
+            remove { abvx -= value; }
+        }
+        public event System.EventHandler<getCourierMasterSearchCompletedEventArgs> getCourierMasterSearchCompleted {
+            add { abvy += value; }
+            remove { abvy -= value; }
+        }
+        public event System.EventHandler<getDebitCreditNoteDetailsCompletedEventArgs> getDebitCreditNoteDetailsCompleted {
+            add { abvz += value; }
+            remove { abvz -= value; }
+        }
+        public event System.EventHandler<getCashBankClientCompletedEventArgs> getCashBankClientCompleted {
+            add { abwa += value; }
+            remove { abwa -= value; }
+        }
+        public event System.EventHandler<FinancedigitalclifilterCompletedEventArgs> FinancedigitalclifilterCompleted {
+            add { abwb += value; }
+            remove { abwb -= value; }
+        }
+        public event System.EventHandler<GetFinanceDematConfDetailsCompletedEventArgs> GetFinanceDematConfDetailsCompleted {
+            add { abwc += value; }
+            remove { abwc -= value; }
+        }
+        public event System.EventHandler<getClientPrintInformationCompletedEventArgs> getClientPrintInformationCompleted {
+            add { abwd += value; }
+            remove { abwd -= value; }
+        }
+        public event System.EventHandler<getClientEmailInformationCompletedEventArgs> getClientEmailInformationCompleted {
+            add { abwe += value; }
+            remove { abwe -= value; }
+        }
+        public event System.EventHandler<getClientFDInformationCompletedEventArgs> getClientFDInformationCompleted {
+            add { abwf += value; }
+            remove { abwf -= value; }
+        }
+        public event System.EventHandler<GetHoldingStatementDetailsCompletedEventArgs> GetHoldingStatementDetailsCompleted {
+            add { abwg += value; }
+            remove { abwg -= value; }
+        }
+        public event System.EventHandler<DematTransactionReconciliationCompletedEventArgs> DematTransactionReconciliationCompleted {
+            add { abwh += value; }
+            remove { abwh -= value; }
+        }
+        /// <summary>
+        /// ContractregisterCompleted and getDosContractregisterCompleted are separate events with
+        /// separate fields, so a handler subscribed to one is never called for the other.
+        /// </summary>
+        public event System.EventHandler<ContractregisterCompletedEventArgs> ContractregisterCompleted {
+            add { abwi += value; }
+            remove { abwi -= value; }
+        }
+        public event System.EventHandler<getDosContractregisterCompletedEventArgs> getDosContractregisterCompleted {
+            add { abwj += value; }
+            remove { abwj -= value; }
+        }
+        public event System.EventHandler<getCBCodeCompletedEventArgs> getCBCodeCompleted {
+            add { abwk += value; }
+            remove { abwk -= value; }
+        }
+    }
+}

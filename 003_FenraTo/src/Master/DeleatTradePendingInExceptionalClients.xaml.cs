@@ -1,0 +1,27 @@
+using System.Data;
+using System.Windows;
+using System.Windows.Controls;
+using LDMain.RDBA;
+using AppControls; 
+using LDAdmin.BusinessLogic;
+using LDAddon;
+using DevExpress.Xpf.Grid;
+using DevExpress.Xpf.Editors;
+using Model;
+using DevExpress.Xpf.Editors.Settings;
+using DevExpress.Xpf.Editors.Validation;
+using LDAdmin.BusinessFacade;
+using System.Threading;
+using System.Timers;
+using Timer = System.Timers.Timer;
+using System.Management;
+using LD.Model;
+using System.Windows.Media.Animation;
+using DevExpress.Xpf.Ribbon;
+using static AppControls.Enums;
+using DataSet = System.Data.DataSet;
+using DevExpress.XtraPrinting;
+
+namespace FenraTo.Master
+{
+}

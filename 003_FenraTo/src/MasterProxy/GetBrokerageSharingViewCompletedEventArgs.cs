@@ -1,0 +1,39 @@
+using System;
+using System.Collections.Generic;
+using LDMain.Model;
+
+namespace FenraTo.MasterProxy
+{
+   /// <summary>
+   /// Zip package, record count and permitted buttons sit in slots 0, 1 and 2 of the results array.
+   /// </summary>
+   public class GetBrokerageSharingViewCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        private object[] results;
+        
+        public clsZipFile Result {
+            get {
+                return ((clsZipFile)(this.results[0]));
+            }
+        }
+        public int vCount
+        {
+            get
+            {
+                // A null or non-int slot 1 throws when unboxed.
+                return ((int)(this.results[1]));
+            }
+        }
+        public List<string> RoleButton
+        {
+            get
+            {
+                return ((List<string>)(this.results[2]));
+            }
+        }
+
+        public GetBrokerageSharingViewCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : base(error, cancelled, userState)
+        {
+            this.results = results;
+        }
+    }
+}

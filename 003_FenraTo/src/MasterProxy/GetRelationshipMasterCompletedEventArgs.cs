@@ -1,0 +1,29 @@
+using System;
+using LDMain.Model;
+
+namespace FenraTo.MasterProxy
+{
+   /// <summary>
+   /// Slot 0 is the zip package and slot 1 the boxed int count; no button list is carried.
+   /// </summary>
+   public class GetRelationshipMasterCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        private object[] results;
+        public clsZipFile Result {
+            get {
+                return ((clsZipFile)(this.results[0]));
+            }
+        }
+        public int vCount
+        {
+            get
+            {
+                return ((int)(this.results[1]));
+            }
+        }
+
+        public GetRelationshipMasterCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : base(error, cancelled, userState)
+        {
+            this.results = results;
+        }
+    }
+}

@@ -1,0 +1,160 @@
+namespace FenraTo.MasterProxy {
+    
+    
+    public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
+        /// <summary>
+        /// Adds a handler to a delegate field without a lock, so concurrent subscribers from
+        /// different threads never lose each other's handlers. Delegates are immutable, so each
+        /// attempt builds a new combined instance and publishes it only if the field still holds
+        /// the value it was built from.
+        /// </summary>
+        private static void CombineCompletedHandler<THandler>(ref THandler field, THandler value) where THandler : class {
+            THandler current = field;
+            THandler previous;
+            do {
+                previous = current;
+                // A null field or a null value is accepted: combining with null yields the other
+                // operand, so the first subscriber simply becomes the field's value.
+                THandler combined = (THandler)(object)System.Delegate.Combine((System.Delegate)(object)previous, (System.Delegate)(object)value);
+                // Publishes the combined delegate only if no other thread changed the field since
+                // it was read; the returned value is whatever the field held, which becomes the
+                // base for the next attempt.
+                current = System.Threading.Interlocked.CompareExchange<THandler>(ref field, combined, previous);
+            } while (!ReferenceEquals(current, previous));
+        }
+        
+        /// <summary>
+        /// Mirror of the add path: removes one handler with the same compare-and-retry loop, so an
+        /// unsubscribe racing a subscribe on another thread cannot resurrect or drop a handler.
+        /// </summary>
+        private static void RemoveCompletedHandler<THandler>(ref THandler field, THandler value) where THandler : class {
+            THandler current = field;
+            THandler previous;
+            do {
+                previous = current;
+                // If the handler is subscribed more than once only its last occurrence is removed;
+                // removing one that is not present returns the list unchanged, and removing the
+                // only handler leaves the field null.
+                THandler reduced = (THandler)(object)System.Delegate.Remove((System.Delegate)(object)previous, (System.Delegate)(object)value);
+                // A failed exchange means another thread got in first; the loop retries against
+                // the newer list rather than overwriting it.
+                current = System.Threading.Interlocked.CompareExchange<THandler>(ref field, reduced, previous);
+            } while (!ReferenceEquals(current, previous));
+        }
+        
+        /// <summary>
+        /// Every completion event below follows one pattern: custom accessors route through the
+        /// lock-free helpers, each event owning its own backing field, so subscribers to one
+        /// request type never affect another.
+        /// </summary>
+        public event System.EventHandler<GetChqBookDetailsCompletedEventArgs> GetChqBookDetailsCompleted {
+            add { CombineCompletedHandler(ref acbl, value); }
+            remove { RemoveCompletedHandler(ref acbl, value); }
+        }
+        
+        public event System.EventHandler<getWholeChequeBookCompletedEventArgs> getWholeChequeBookCompleted {
+            add { CombineCompletedHandler(ref acbm, value); }
+            remove { RemoveCompletedHandler(ref acbm, value); }
+        }
+        
+        public event System.EventHandler<getBankListTableSearchCompletedEventArgs> getBankListTableSearchCompleted {
+            add { CombineCompletedHandler(ref acbn, value); }
+            remove { RemoveCompletedHandler(ref acbn, value); }
+        }
+        
+        public event System.EventHandler<getChequeDosFileCompletedEventArgs> getChequeDosFileCompleted {
+            add { CombineCompletedHandler(ref acbo, value); }
+            remove { RemoveCompletedHandler(ref acbo, value); }
+        }
+        
+        public event System.EventHandler<CheckSwBehaviourRoleCompletedEventArgs> CheckSwBehaviourRoleCompleted {
+            add { CombineCompletedHandler(ref acbp, value); }
+            remove { RemoveCompletedHandler(ref acbp, value); }
+        }
+        
+        public event System.EventHandler<GetSotwareBehaviourCompletedEventArgs> GetSotwareBehaviourCompleted {
+            add { CombineCompletedHandler(ref acbq, value); }
+            remove { RemoveCompletedHandler(ref acbq, value); }
+        }
+        
+        public event System.EventHandler<SetSoftwareBehaviourCompletedEventArgs> SetSoftwareBehaviourCompleted {
+            add { CombineCompletedHandler(ref acbr, value); }
+            remove { RemoveCompletedHandler(ref acbr, value); }
+        }
+        
+        public event System.EventHandler<getExchangeSecurityCodeCompletedEventArgs> getExchangeSecurityCodeCompleted {
+            add { CombineCompletedHandler(ref acbs, value); }
+            remove { RemoveCompletedHandler(ref acbs, value); }
+        }
+        
+        public event System.EventHandler<SetDerivativeMarketOprCompletedEventArgs> SetDerivativeMarketOprCompleted {
+            add { CombineCompletedHandler(ref acbt, value); }
+            remove { RemoveCompletedHandler(ref acbt, value); }
+        }
+        
+        public event System.EventHandler<SearchDerivativeMarketCompletedEventArgs> SearchDerivativeMarketCompleted {
+            add { CombineCompletedHandler(ref acbu, value); }
+            remove { RemoveCompletedHandler(ref acbu, value); }
+        }
+        
+        public event System.EventHandler<GetBrowseExchangeDetailsCompletedEventArgs> GetBrowseExchangeDetailsCompleted {
+            add { CombineCompletedHandler(ref acbv, value); }
+            remove { RemoveCompletedHandler(ref acbv, value); }
+        }
+        
+        public event System.EventHandler<getDerivativeDosFileCompletedEventArgs> getDerivativeDosFileCompleted {
+            add { CombineCompletedHandler(ref acbw, value); }
+            remove { RemoveCompletedHandler(ref acbw, value); }
+        }
+        
+        public event System.EventHandler<getDerivativeSearchCompletedEventArgs> getDerivativeSearchCompleted {
+            add { CombineCompletedHandler(ref acbx, value); }
+            remove { RemoveCompletedHandler(ref acbx, value); }
+        }
+        
+        public event System.EventHandler<getInstrumentCompletedEventArgs> getInstrumentCompleted {
+            add { CombineCompletedHandler(ref acby, value); }
+            remove { RemoveCompletedHandler(ref acby, value); }
+        }
+        
+        public event System.EventHandler<GetBankMasterLoadCompletedEventArgs> GetBankMasterLoadCompleted {
+            add { CombineCompletedHandler(ref acbz, value); }
+            remove { RemoveCompletedHandler(ref acbz, value); }
+        }
+        
+        public event System.EventHandler<SetBankMasterCompletedEventArgs> SetBankMasterCompleted {
+            add { CombineCompletedHandler(ref acca, value); }
+            remove { RemoveCompletedHandler(ref acca, value); }
+        }
+        
+        public event System.EventHandler<getBankSearchCompletedEventArgs> getBankSearchCompleted {
+            add { CombineCompletedHandler(ref accb, value); }
+            remove { RemoveCompletedHandler(ref accb, value); }
+        }
+        
+        public event System.EventHandler<GetRTGSBankMasterCompletedEventArgs> GetRTGSBankMasterCompleted {
+            add { CombineCompletedHandler(ref accc, value); }
+            remove { RemoveCompletedHandler(ref accc, value); }
+        }
+        
+        public event System.EventHandler<SetRTGSBankMasterCompletedEventArgs> SetRTGSBankMasterCompleted {
+            add { CombineCompletedHandler(ref accd, value); }
+            remove { RemoveCompletedHandler(ref accd, value); }
+        }
+        
+        public event System.EventHandler<getRTGSBankDosFileCompletedEventArgs> getRTGSBankDosFileCompleted {
+            add { CombineCompletedHandler(ref acce, value); }
+            remove { RemoveCompletedHandler(ref acce, value); }
+        }
+        
+        public event System.EventHandler<getRTGSBankSearchCompletedEventArgs> getRTGSBankSearchCompleted {
+            add { CombineCompletedHandler(ref accf, value); }
+            remove { RemoveCompletedHandler(ref accf, value); }
+        }
+        
+        public event System.EventHandler<GetPaymentDeterminationCompletedEventArgs> GetPaymentDeterminationCompleted {
+            add { CombineCompletedHandler(ref accg, value); }
+            remove { RemoveCompletedHandler(ref accg, value); }
+        }
+    }
+}

@@ -1,0 +1,21 @@
+using System;
+using LDMain.Model;
+
+namespace FenraTo.MasterProxy
+{
+   /// <summary>
+   /// Result reads slot 0 as the zip package; a wrong type there throws on cast.
+   /// </summary>
+   public class getBankCodeDetailsCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        private object[] results;
+        public clsZipFile Result {
+            get {
+                return ((clsZipFile)(this.results[0]));
+            }
+        }
+        public getBankCodeDetailsCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : base(error, cancelled, userState)
+        {
+            this.results = results;
+        }
+    }
+}

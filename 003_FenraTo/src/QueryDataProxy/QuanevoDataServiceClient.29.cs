@@ -1,0 +1,233 @@
+#pragma warning disable 1591
+
+namespace FenraTo.QueryDataProxy {
+    using System;
+    using System.ServiceModel;
+    
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
+    public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
+        
+        public Model.clsZipFile Nbfcctrl(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) {
+            if (this.TwoTier) {
+                return new BLL.bllDashBoard(this.CurrentUserObj).Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
+            }
+            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+            return QuanevoDataClient.Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
+        }
+        
+        public System.Threading.Tasks.Task<Model.clsZipFile> NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) {
+            if (this.TwoTier) {
+                return new BLL.bllDashBoard(this.CurrentUserObj).NbfcctrlAsync(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
+            }
+            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+            return QuanevoDataClient.NbfcctrlAsync(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
+        }
+        
+        public event System.EventHandler<NbfcctrlCompletedEventArgs> NbfcctrlCompleted;
+
+        public void NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode, object userState) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate { 
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllDashBoard(this.CurrentUserObj).Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
+                    }
+                    else
+                    {
+                        var QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+                        mResult = QuanevoDataClient.Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
+                     }                   
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() => { 
+                if((this.NbfcctrlCompleted != null)) {
+                        this.NbfcctrlCompleted(this, new NbfcctrlCompletedEventArgs(new object[] {
+                                        mResult}, _Exception, false, userState));
+                    }
+                }));                  
+            });
+        }
+        
+        public Model.clsZipFile IVRLogDetails(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) {
+            if (this.TwoTier) {
+                return new BLL.bllDashBoard(this.CurrentUserObj).IVRLogDetails(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
+            }
+            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+            return QuanevoDataClient.IVRLogDetails(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
+        }
+        
+        public System.Threading.Tasks.Task<Model.clsZipFile> IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) {
+            if (this.TwoTier) {
+                return new BLL.bllDashBoard(this.CurrentUserObj).IVRLogDetailsAsync(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
+            }
+            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+            return QuanevoDataClient.IVRLogDetailsAsync(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
+        }
+        
+        public event System.EventHandler<IVRLogDetailsCompletedEventArgs> IVRLogDetailsCompleted;
+        
+        public void IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode, object userState) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate { 
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllDashBoard(this.CurrentUserObj).IVRLogDetails(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
+                    }
+                    else
+                    {
+                        var QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+                        mResult = QuanevoDataClient.IVRLogDetails(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
+                     }                   
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() => { 
+                if((this.IVRLogDetailsCompleted != null)) {
+                        this.IVRLogDetailsCompleted(this, new IVRLogDetailsCompletedEventArgs(new object[] {
+                                        mResult}, _Exception, false, userState));
+                    }
+                }));                  
+            });
+        }
+        
+        public System.Collections.Generic.List<string> GetRolesDetails(string AddRole, string EditRole, string DeleteRole) {
+            if (this.TwoTier) {
+                return new BLL.bllLDClassLibrary(this.CurrentUserObj).GetRolesDetails(AddRole, EditRole, DeleteRole);
+            }
+            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+            return QuanevoDataClient.GetRolesDetails(AddRole, EditRole, DeleteRole);
+        }
+        
+        public System.Threading.Tasks.Task<System.Collections.Generic.List<string>> GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole) {
+            if (this.TwoTier) {
+                return new BLL.bllLDClassLibrary(this.CurrentUserObj).GetRolesDetailsAsync(AddRole, EditRole, DeleteRole);
+            }
+            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+            return QuanevoDataClient.GetRolesDetailsAsync(AddRole, EditRole, DeleteRole);
+        }
+        
+        public event System.EventHandler<GetRolesDetailsCompletedEventArgs> GetRolesDetailsCompleted;
+        
+        public void GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole, object userState) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate { 
+                System.Exception _Exception = null;
+                System.Collections.Generic.List<string> mResult = new System.Collections.Generic.List<string>();
+                try {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).GetRolesDetails(AddRole, EditRole, DeleteRole);
+                    }
+                    else
+                    {
+                        var QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+                        mResult = QuanevoDataClient.GetRolesDetails(AddRole, EditRole, DeleteRole);
+                     }                   
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() => { 
+                if((this.GetRolesDetailsCompleted != null)) {
+                        this.GetRolesDetailsCompleted(this, new GetRolesDetailsCompletedEventArgs(new object[] {
+                                        mResult}, _Exception, false, userState));
+                    }
+                }));                  
+            });
+        }
+        
+        public Model.clsZipFile getProbableBreak(Model.ShortageDeliveryEntity param) {
+            if (this.TwoTier) {
+                return new BLL.bllShortageDelivery(this.CurrentUserObj).getProbableBreak(param);
+            }
+            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+            return QuanevoDataClient.getProbableBreak(param);
+        }
+        
+        public System.Threading.Tasks.Task<Model.clsZipFile> getProbableBreakAsync(Model.ShortageDeliveryEntity param) {
+            if (this.TwoTier) {
+                return new BLL.bllShortageDelivery(this.CurrentUserObj).getProbableBreakAsync(param);
+            }
+            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+            return QuanevoDataClient.getProbableBreakAsync(param);
+        }
+        
+        public event System.EventHandler<getProbableBreakCompletedEventArgs> getProbableBreakCompleted;
+        
+        public void getProbableBreakAsync(Model.ShortageDeliveryEntity param, object userState) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate { 
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllShortageDelivery(this.CurrentUserObj).getProbableBreak(param);
+                    }
+                    else
+                    {
+                        var QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+                        mResult = QuanevoDataClient.getProbableBreak(param);
+                     }                   
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() => { 
+                if((this.getProbableBreakCompleted != null)) {
+                        this.getProbableBreakCompleted(this, new getProbableBreakCompletedEventArgs(new object[] {
+                                        mResult}, _Exception, false, userState));
+                    }
+                }));                  
+            });
+        }
+        
+        public Model.clsZipFile getExchProbableBreak(Model.ShortageDeliveryEntity param) {
+            if (this.TwoTier) {
+                return new BLL.bllShortageDelivery(this.CurrentUserObj).getExchProbableBreak(param);
+            }
+            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+            return QuanevoDataClient.getExchProbableBreak(param);
+        }
+        
+        public System.Threading.Tasks.Task<Model.clsZipFile> getExchProbableBreakAsync(Model.ShortageDeliveryEntity param) {
+            if (this.TwoTier) {
+                return new BLL.bllShortageDelivery(this.CurrentUserObj).getExchProbableBreakAsync(param);
+            }
+            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+            return QuanevoDataClient.getExchProbableBreakAsync(param);
+        }
+        
+        public event System.EventHandler<getExchProbableBreakCompletedEventArgs> getExchProbableBreakCompleted;
+        
+        public void getExchProbableBreakAsync(Model.ShortageDeliveryEntity param, object userState) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate { 
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                try {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllShortageDelivery(this.CurrentUserObj).getExchProbableBreak(param);
+                    }
+                    else
+                    {
+                        var QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
+                        mResult = QuanevoDataClient.getExchProbableBreak(param);
+                     }                   
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() => { 
+                if((this.getExchProbableBreakCompleted != null)) {
+                        this.getExchProbableBreakCompleted(this, new getExchProbableBreakCompletedEventArgs(new object[] {
+                                        mResult}, _Exception, false, userState));
+                    }
+                }));                  
+            });
+        }
+    }
+    }
+
+#pragma warning restore 1591

@@ -1,0 +1,19 @@
+namespace FenraTo.ReportDataProxy {
+    
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.3752.0")]
+    public class GetNormalDepositoryDosFileCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        public System.Collections.Generic.List<Model.clsZipFile> Result {
+            get {
+                return ((System.Collections.Generic.List<Model.clsZipFile>)(this.results[0]));
+            }
+        }
+        public GetNormalDepositoryDosFileCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
+                base(error, cancelled, userState) {
+            this.results = results;
+        }
+    }
+}

@@ -1,0 +1,568 @@
+namespace FenraTo.ReportDataProxy {
+    public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
+        
+        /// <summary>
+        /// Completion event for the liquidation layout call. Like every event below, it keeps its
+        /// handlers in one backing delegate field and changes that field only through a lock-free
+        /// compare-and-swap loop, so subscribing and unsubscribing from several threads at once
+        /// never loses a handler.
+        /// </summary>
+        public event System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs> GetLiqLayoutDetail_WPFCompleted {
+            add {
+                // Take a snapshot of the current handler list first. Delegates are immutable, so
+                // Combine builds a new list and leaves the snapshot as it was.
+                var eventHandler = adpk;
+                var updatedEventHandler = (System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                // The swap only succeeds if the field still holds the snapshot. If another thread
+                // subscribed or unsubscribed in between, the comparison fails and the loop runs
+                // again, so that thread's change is not overwritten.
+                while (System.Threading.Interlocked.CompareExchange(ref adpk, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    // Re-read the field after a lost race and rebuild the new list from the latest
+                    // value, not the old snapshot.
+                    eventHandler = adpk;
+                    updatedEventHandler = (System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            // Unsubscribing uses the same loop with Delegate.Remove. Removing a handler that was
+            // never added leaves the list as it is, and removing the last handler sets the field
+            // to null.
+            remove {
+                var eventHandler = adpk;
+                // Remove takes out only the last matching occurrence, so a handler added twice has
+                // to be removed twice before it stops firing.
+                var updatedEventHandler = (System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                // If nothing changed between the read and the swap, this loop does not repeat. It
+                // only spins while other threads keep changing the same field.
+                while (System.Threading.Interlocked.CompareExchange(ref adpk, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpk;
+                    updatedEventHandler = (System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for sending liquidation letter mail. Its handlers are kept in adpl with
+        /// the same compare-and-swap pattern as above.
+        /// </summary>
+        public event System.EventHandler<SendLiquidationLetterMailCompletedEventArgs> SendLiquidationLetterMailCompleted {
+            add {
+                var eventHandler = adpl;
+                var updatedEventHandler = (System.EventHandler<SendLiquidationLetterMailCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                // Each event has its own backing field, so a retry here never blocks or delays
+                // changes to any other event.
+                while (System.Threading.Interlocked.CompareExchange(ref adpl, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpl;
+                    updatedEventHandler = (System.EventHandler<SendLiquidationLetterMailCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpl;
+                var updatedEventHandler = (System.EventHandler<SendLiquidationLetterMailCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                // Unsubscribing compares against adpl alone. Changes to the other events' fields
+                // never force a retry here.
+                while (System.Threading.Interlocked.CompareExchange(ref adpl, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpl;
+                    updatedEventHandler = (System.EventHandler<SendLiquidationLetterMailCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the contract print call, backed by adpm. The field and the delegate
+        /// type have to match in every line of both accessors, or handlers end up in the wrong list
+        /// or the cast fails.
+        /// </summary>
+        public event System.EventHandler<GetExContractprintCompletedEventArgs> GetExContractprintCompleted {
+            add {
+                var eventHandler = adpm;
+                var updatedEventHandler = (System.EventHandler<GetExContractprintCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                // The cast back to the typed EventHandler is needed because Delegate.Combine
+                // returns the base Delegate type. The compare-and-swap works on references, so no
+                // lock is held.
+                while (System.Threading.Interlocked.CompareExchange(ref adpm, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpm;
+                    updatedEventHandler = (System.EventHandler<GetExContractprintCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpm;
+                var updatedEventHandler = (System.EventHandler<GetExContractprintCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpm, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpm;
+                    updatedEventHandler = (System.EventHandler<GetExContractprintCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the cash equivalents call, backed by adpn.
+        /// </summary>
+        public event System.EventHandler<GetCashEquivalentsCompletedEventArgs> GetCashEquivalentsCompleted {
+            add {
+                var eventHandler = adpn;
+                var updatedEventHandler = (System.EventHandler<GetCashEquivalentsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                // If value is null, Combine returns the current list unchanged, so the swap
+                // succeeds and nothing is added.
+                while (System.Threading.Interlocked.CompareExchange(ref adpn, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpn;
+                    updatedEventHandler = (System.EventHandler<GetCashEquivalentsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpn;
+                var updatedEventHandler = (System.EventHandler<GetCashEquivalentsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpn, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpn;
+                    updatedEventHandler = (System.EventHandler<GetCashEquivalentsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the collateral register print call, backed by adpo. The lowercase
+        /// name is the public event name, so subscribers must use that exact spelling.
+        /// </summary>
+        public event System.EventHandler<getCollateralRegisterPrintCompletedEventArgs> getCollateralRegisterPrintCompleted {
+            add {
+                var eventHandler = adpo;
+                var updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpo, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpo;
+                    updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpo;
+                var updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpo, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpo;
+                    updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the opening balance master call, backed by adpp.
+        /// </summary>
+        public event System.EventHandler<GetDosOpbalMasterCompletedEventArgs> GetDosOpbalMasterCompleted {
+            add {
+                var eventHandler = adpp;
+                var updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpp, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpp;
+                    updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpp;
+                var updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpp, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpp;
+                    updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the cash and bank details call, backed by adpq.
+        /// </summary>
+        public event System.EventHandler<getcashbankdetailsCompletedEventArgs> getcashbankdetailsCompleted {
+            add {
+                var eventHandler = adpq;
+                var updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpq, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpq;
+                    updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpq;
+                var updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpq, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpq;
+                    updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the narration master call, backed by adpr.
+        /// </summary>
+        public event System.EventHandler<getDosNarrMastCompletedEventArgs> getDosNarrMastCompleted {
+            add {
+                var eventHandler = adpr;
+                var updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpr, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpr;
+                    updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpr;
+                var updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpr, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpr;
+                    updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the brokerage call, backed by adps.
+        /// </summary>
+        public event System.EventHandler<getBrokerageCompletedEventArgs> getBrokerageCompleted {
+            add {
+                var eventHandler = adps;
+                var updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adps, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adps;
+                    updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adps;
+                var updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adps, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adps;
+                    updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the exposure figures call, backed by adpt.
+        /// </summary>
+        public event System.EventHandler<getNbfcExpoCompletedEventArgs> getNbfcExpoCompleted {
+            add {
+                var eventHandler = adpt;
+                var updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpt, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpt;
+                    updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpt;
+                var updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpt, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpt;
+                    updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the cash-segment report, backed by adpu. It is separate from the
+        /// cash-segment details event below, so a handler on one never fires for the other.
+        /// </summary>
+        public event System.EventHandler<GetCashSegmentReportCompletedEventArgs> GetCashSegmentReportCompleted {
+            add {
+                var eventHandler = adpu;
+                var updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpu, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpu;
+                    updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpu;
+                var updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpu, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpu;
+                    updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the cash-segment details call, backed by adpv.
+        /// </summary>
+        public event System.EventHandler<getCashSegmentDetailsCompletedEventArgs> getCashSegmentDetailsCompleted {
+            add {
+                var eventHandler = adpv;
+                var updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpv, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpv;
+                    updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpv;
+                var updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpv, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpv;
+                    updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the net position export, backed by adpw.
+        /// </summary>
+        public event System.EventHandler<ExportNetPositionRptCompletedEventArgs> ExportNetPositionRptCompleted {
+            add {
+                var eventHandler = adpw;
+                var updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpw, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpw;
+                    updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpw;
+                var updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpw, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpw;
+                    updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the cost-base PDF call, backed by adpx.
+        /// </summary>
+        public event System.EventHandler<CostBaseEtrPdfCompletedEventArgs> CostBaseEtrPdfCompleted {
+            add {
+                var eventHandler = adpx;
+                var updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpx, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpx;
+                    updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpx;
+                var updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpx, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpx;
+                    updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the cash-segment cost-basis report, backed by adpy.
+        /// </summary>
+        public event System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs> getCashSegmentCostBasisRptCompleted {
+            add {
+                var eventHandler = adpy;
+                var updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpy, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpy;
+                    updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpy;
+                var updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpy, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpy;
+                    updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the client bill report, backed by adpz. The client bill events that
+        /// follow each have their own field, so a screen has to subscribe to each call it starts.
+        /// </summary>
+        public event System.EventHandler<getClientBillRptCompletedEventArgs> getClientBillRptCompleted {
+            add {
+                var eventHandler = adpz;
+                var updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpz, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpz;
+                    updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adpz;
+                var updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adpz, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adpz;
+                    updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the client bill export, backed by adqa. The field names go on from
+        /// adpz to adqa, so they must not be renamed out of order with their events.
+        /// </summary>
+        public event System.EventHandler<ExportClientBillRptCompletedEventArgs> ExportClientBillRptCompleted {
+            add {
+                var eventHandler = adqa;
+                var updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqa, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqa;
+                    updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adqa;
+                var updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqa, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqa;
+                    updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for listing client bill data files, backed by adqb.
+        /// </summary>
+        public event System.EventHandler<GetClientBillDatFilesCompletedEventArgs> GetClientBillDatFilesCompleted {
+            add {
+                var eventHandler = adqb;
+                var updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqb, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqb;
+                    updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adqb;
+                var updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqb, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqb;
+                    updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for downloading a client bill data file, backed by adqc.
+        /// </summary>
+        public event System.EventHandler<GetClientBillDatDownloadCompletedEventArgs> GetClientBillDatDownloadCompleted {
+            add {
+                var eventHandler = adqc;
+                var updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqc, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqc;
+                    updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adqc;
+                var updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqc, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqc;
+                    updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the client bill export list, backed by adqd.
+        /// </summary>
+        public event System.EventHandler<getClientBillExportListCompletedEventArgs> getClientBillExportListCompleted {
+            add {
+                var eventHandler = adqd;
+                var updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqd, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqd;
+                    updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adqd;
+                var updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqd, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqd;
+                    updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the entire-bill client report, backed by adqe.
+        /// </summary>
+        public event System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs> GetClientBillEntireBillRptCompleted {
+            add {
+                var eventHandler = adqe;
+                var updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqe, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqe;
+                    updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            remove {
+                var eventHandler = adqe;
+                var updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqe, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqe;
+                    updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+        
+        /// <summary>
+        /// Completion event for the client bill text-mode report, backed by adqf. It is the last
+        /// event in this part of the class and follows the same add and remove loop.
+        /// </summary>
+        public event System.EventHandler<GetClientBillDosReportCompletedEventArgs> GetClientBillDosReportCompleted {
+            add {
+                var eventHandler = adqf;
+                var updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqf, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqf;
+                    updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
+                }
+            }
+            // As with the others, a handler left subscribed keeps its subscriber reachable for as
+            // long as this client lives, so screens should unsubscribe here when they close.
+            remove {
+                var eventHandler = adqf;
+                var updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                while (System.Threading.Interlocked.CompareExchange(ref adqf, updatedEventHandler, eventHandler) != eventHandler)
+                {
+                    eventHandler = adqf;
+                    updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
+                }
+            }
+        }
+    }
+}

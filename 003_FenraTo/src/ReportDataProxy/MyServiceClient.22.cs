@@ -1,0 +1,234 @@
+namespace FenraTo.ReportDataProxy {
+    using System;
+
+
+    public partial class MyServiceClient : System.ServiceModel.ClientBase<FenraTo.ReportDataProxy.MyService>, FenraTo.ReportDataProxy.MyService {
+
+        /// <summary>
+        /// Fire-and-forget wrapper for the contract print request. The caller keeps no handle, so
+        /// it cannot await completion, cancel, or tell whether the request was sent. Any outcome
+        /// has to arrive through whatever the channel operation does with userState.
+        /// </summary>
+        public void GetExContractprintAsync(System.Collections.Generic.List<Model.Institutionalsumm> _ListContract, System.DateTime tdTrandate, int tnInstrateupdate, string tcOutput, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcScripfilter, int tnPrintbouncedcontract, string tcClientfilter, int tnOnlyfailures, int tnSortorder, int tnNewFormat, int tnUseStrikeprice, string tcOptionname, bool tblasttradedt, string GetExContract, int tnNoofCopies, int tnGSTContract, string tcBuysellindicator, int tnEnableclearcorp, int tnentireproduct, int tnproductcode, object userState = null) {
+            // StartNew queues this lambda on the thread pool and the method returns at once,
+            // before the channel call has been made. Nothing holds the returned Task, so an
+            // exception thrown by the call, such as a faulted channel or a timeout, is never
+            // observed by the caller and no result or error surfaces here.
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                // The lambda captures the _ListContract reference, not a snapshot of it. If the
+                // caller adds to or clears the list after this method returns but before the pool
+                // thread runs, the request carries the changed contents.
+                base.Channel.GetExContractprintAsync(_ListContract, tdTrandate, tnInstrateupdate, tcOutput, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, tcScripfilter, tnPrintbouncedcontract, tcClientfilter, tnOnlyfailures, tnSortorder, tnNewFormat, tnUseStrikeprice, tcOptionname, tblasttradedt, GetExContract, tnNoofCopies, tnGSTContract, tcBuysellindicator, tnEnableclearcorp, tnentireproduct, tnproductcode, userState);
+            });
+        }
+
+        /// <summary>
+        /// Same background pattern as the other methods here. Two calls made back to back are
+        /// queued as separate tasks, so they may reach the service in either order.
+        /// </summary>
+        public void GetCashEquivalentsAsync(int tdAngleSelection, string tcCollateralstatus, int EntireDates, System.DateTime StartDate, System.DateTime EndDate, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                // base.Channel is read on the pool thread, not the calling thread, so the client
+                // must not be closed or aborted until the queued calls have run.
+                base.Channel.GetCashEquivalentsAsync(tdAngleSelection, tcCollateralstatus, EntireDates, StartDate, EndDate, userState);
+            });
+        }
+
+        /// <summary>
+        /// _Param is captured by reference. Changes the caller makes to it after this returns can
+        /// show up in the request sent.
+        /// </summary>
+        public void getCollateralRegisterPrintAsync(Model.ModBreakupParamSC _Param, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                // userState defaults to null and is passed through unchanged. It is never read in
+                // this class.
+                base.Channel.getCollateralRegisterPrintAsync(_Param, userState);
+            });
+        }
+
+        /// <summary>
+        /// Starts the opening-balance master text output in the background. File name, copy count
+        /// and file type are passed on unvalidated, so bad values only fail inside the queued call,
+        /// where nothing observes them.
+        /// </summary>
+        public void GetDosOpbalMasterAsync(string ccboExch, string ccboBranch, string tcfilename, int tncopies, int tnFileType, int nchkentExch, int nchkentBranch, string tcFirmname, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.GetDosOpbalMasterAsync(ccboExch, ccboBranch, tcfilename, tncopies, tnFileType, nchkentExch, nchkentBranch, tcFirmname, userState);
+            });
+        }
+
+        /// <summary>
+        /// Cash and bank book request. The date range and filters are forwarded as given; no check
+        /// here ensures tdStartdate is not after tdEnddate.
+        /// </summary>
+        public void getcashbankdetailsAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string p_XmlFileName, string lcDosFileName, int tnCopies, string ctxtFileName, int tncopgReportoutput, string tcPreFinYear, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                // Every argument is captured when the lambda is built. The DateTime and int values
+                // are copies, while the strings are immutable, so later caller changes cannot
+                // alter them.
+                base.Channel.getcashbankdetailsAsync(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, p_XmlFileName, lcDosFileName, tnCopies, ctxtFileName, tncopgReportoutput, tcPreFinYear, userState);
+            });
+        }
+
+        /// <summary>
+        /// Narration master text output, queued like the others with no completion signal back to
+        /// the caller.
+        /// </summary>
+        public void getDosNarrMastAsync(string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.getDosNarrMastAsync(tcfilename, tncopies, tnFileType, tcFirmname, userState);
+            });
+        }
+
+        /// <summary>
+        /// Brokerage report. The long positional argument list must match the contract operation's
+        /// parameter order exactly. Adjacent parameters of the same type, such as tcZonefilter and
+        /// tcRegionfilter, can be swapped without any compile error.
+        /// </summary>
+        public void getBrokerageAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcTransactiontype, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string lcFirmFilter, int tnEntireproduct, string tcProductfilter, string lcReportOutput, string OptionType, string tcStartclientname, string tcEndclientname, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                // The order here mirrors the signature above one for one. Keep the two in step
+                // whenever a parameter is added or moved.
+                base.Channel.getBrokerageAsync(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcTransactiontype, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, lcFirmFilter, tnEntireproduct, tcProductfilter, lcReportOutput, OptionType, tcStartclientname, tcEndclientname, userState);
+            });
+        }
+
+        /// <summary>
+        /// Background request for the NBFC exposure data, using the same session id and zone,
+        /// region and branch filters as the other reports.
+        /// </summary>
+        public void getNbfcExpoAsync(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdMarketdate, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcMainstring, string tcSubstring, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.getNbfcExpoAsync(tnDatasessionid, tdStartdate, tdEnddate, tdMarketdate, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcMainstring, tcSubstring, userState);
+            });
+        }
+
+        /// <summary>
+        /// The filter object and the list parameter are captured by reference and read only when
+        /// the pool thread runs.
+        /// </summary>
+        public void GetCashSegmentReportAsync(Model.CashSegmentClientEntitySC objCashSegmentFilterCriteria, Model.CashSegListParam _listParam, string tnReportOutput, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.GetCashSegmentReportAsync(objCashSegmentFilterCriteria, _listParam, tnReportOutput, userState);
+            });
+        }
+
+        /// <summary>
+        /// This signature is repeated almost exactly by getCashSegmentCostBasisRptAsync. That copy
+        /// ends with tnShowPendingTrades instead of tnReportOutput, IncludeCharges and
+        /// tnExcludeOptionsbf. Edit both if the shared filters change.
+        /// </summary>
+        public void getCashSegmentDetailsAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireClients, string tnReportOutput, bool IncludeCharges, int tnExcludeOptionsbf, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                // Thirty positional arguments plus userState. A mismatch between same-typed
+                // neighbours, like tnStartsettlement and tnEndsettlement, would compile and only
+                // show up in the report data.
+                base.Channel.getCashSegmentDetailsAsync(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, EntireClients, tnReportOutput, IncludeCharges, tnExcludeOptionsbf, userState);
+            });
+        }
+
+        /// <summary>
+        /// Export of the net position report. It shares the filter types with
+        /// GetCashSegmentReportAsync and adds the charges and options-b/f flags.
+        /// </summary>
+        public void ExportNetPositionRptAsync(Model.CashSegmentClientEntitySC objGlobalReport, Model.CashSegListParam _listParam, string tnReportOutput, bool IncludeCharges, int tnExcludeOptionsbf, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.ExportNetPositionRptAsync(objGlobalReport, _listParam, tnReportOutput, IncludeCharges, tnExcludeOptionsbf, userState);
+            });
+        }
+
+        /// <summary>
+        /// The date range is passed here as strings, unlike the DateTime ranges used elsewhere. The
+        /// client does no parsing, so the format is whatever the caller supplies.
+        /// </summary>
+        public void CostBaseEtrPdfAsync(string pcTelnoFen, string lcFinancialYear, string CompanyAdd1, string CompanyAdd2, byte[] CustomeParameter, string tcFileName, string tcReportType, string tcExchange, string tcBookType, string tdFromdate, string tdTodate, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                // CustomeParameter is a byte array captured by reference. Writes to it before the
+                // pool thread runs would change what gets sent.
+                base.Channel.CostBaseEtrPdfAsync(pcTelnoFen, lcFinancialYear, CompanyAdd1, CompanyAdd2, CustomeParameter, tcFileName, tcReportType, tcExchange, tcBookType, tdFromdate, tdTodate, userState);
+            });
+        }
+
+        /// <summary>
+        /// Cost basis variant of the cash segment details request; see the note on
+        /// getCashSegmentDetailsAsync.
+        /// </summary>
+        public void getCashSegmentCostBasisRptAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireClients, int tnShowPendingTrades, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.getCashSegmentCostBasisRptAsync(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, EntireClients, tnShowPendingTrades, userState);
+            });
+        }
+
+        /// <summary>
+        /// Client bill report. objClientBillFilterCriteria is captured by reference like the other
+        /// model objects.
+        /// </summary>
+        public void getClientBillRptAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcClientcode, string tcClientFilter, string tcStartclientname, string tcEndclientname, bool tlStockexchange, string tcDbillCashsettlementfilter, string tcDbillFosettlementfilter, string tcCbillCashsettlementfilter, string tcCbillFosettlementfilter, string BillFilterString, string SortingBy, int EntireClients, int tnEntireDates, System.DateTime tdStartDate, System.DateTime tdEndDate, int tnIgnoreConfirm, string OptionType, Model.NotionalPrfLossFilterCriteria objClientBillFilterCriteria, int tnClearbalance, int tnProductcode, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.getClientBillRptAsync(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, BillFilterString, SortingBy, EntireClients, tnEntireDates, tdStartDate, tdEndDate, tnIgnoreConfirm, OptionType, objClientBillFilterCriteria, tnClearbalance, tnProductcode, userState);
+            });
+        }
+
+        /// <summary>
+        /// Takes two filter objects of the same type, objBillFilterCriteria and
+        /// objClientBillFilterCriteria, at different positions. Passing them in the wrong slots
+        /// compiles without complaint.
+        /// </summary>
+        public void ExportClientBillRptAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcClientcode, string tcClientFilter, string tcStartclientname, string tcEndclientname, bool tlStockexchange, string tcDbillCashsettlementfilter, string tcDbillFosettlementfilter, string tcCbillCashsettlementfilter, string tcCbillFosettlementfilter, string BillFilterString, string SortingBy, int EntireClients, Model.NotionalPrfLossFilterCriteria objBillFilterCriteria, int tnEntireDates, System.DateTime tdStartDate, System.DateTime tdEndDate, int tnIgnoreConfirm, string OptionType, Model.NotionalPrfLossFilterCriteria objClientBillFilterCriteria, int tnProductcode, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.ExportClientBillRptAsync(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, BillFilterString, SortingBy, EntireClients, objBillFilterCriteria, tnEntireDates, tdStartDate, tdEndDate, tnIgnoreConfirm, OptionType, objClientBillFilterCriteria, tnProductcode, userState);
+            });
+        }
+
+        /// <summary>
+        /// This method and GetClientBillDatDownloadAsync have identical parameter lists; only the
+        /// channel operation they call differs.
+        /// </summary>
+        public void GetClientBillDatFilesAsync(int tnAngleselection, string _Ordercriteria, string tcBillFilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, string tcFileLocation, System.DateTime transdt, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.GetClientBillDatFilesAsync(tnAngleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tcFileLocation, transdt, userState);
+            });
+        }
+
+        /// <summary>
+        /// Same arguments as GetClientBillDatFilesAsync, sent to the download operation instead.
+        /// </summary>
+        public void GetClientBillDatDownloadAsync(int tnAngleselection, string _Ordercriteria, string tcBillFilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, string tcFileLocation, System.DateTime transdt, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.GetClientBillDatDownloadAsync(tnAngleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tcFileLocation, transdt, userState);
+            });
+        }
+
+        /// <summary>
+        /// This list request orders its parameters differently from getClientBillRptAsync:
+        /// _Ordercriteria and the client code range come before tnDatasessionid. Do not copy
+        /// argument lists between the two.
+        /// </summary>
+        public void getClientBillExportListAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, string _Ordercriteria, string tcBillFilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, int tnDatasessionid, string tcClientcode, bool tlStockexchange, string tcDbillCashsettlementfilter, string tcDbillFosettlementfilter, string tcCbillCashsettlementfilter, string tcCbillFosettlementfilter, int tnEntireDates, System.DateTime tdStartDate, System.DateTime tdEndDate, int tnIgnoreConfirm, Model.NotionalPrfLossFilterCriteria objClientBillFilterCriteria, string OptionType, int tnProductcode, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.getClientBillExportListAsync(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnDatasessionid, tcClientcode, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, tnEntireDates, tdStartDate, tdEndDate, tnIgnoreConfirm, objClientBillFilterCriteria, OptionType, tnProductcode, userState);
+            });
+        }
+
+        /// <summary>
+        /// Entire-bill variant without the filter object, the sort field or tnClearbalance.
+        /// </summary>
+        public void GetClientBillEntireBillRptAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcClientcode, string tcClientFilter, string tcStartclientname, string tcEndclientname, bool tlStockexchange, string tcDbillCashsettlementfilter, string tcDbillFosettlementfilter, string tcCbillCashsettlementfilter, string tcCbillFosettlementfilter, int tnEntireDates, System.DateTime tdStartDate, System.DateTime tdEndDate, int tnIgnoreConfirm, string OptionType, int tnProductcode, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                base.Channel.GetClientBillEntireBillRptAsync(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, tnEntireDates, tdStartDate, tdEndDate, tnIgnoreConfirm, OptionType, tnProductcode, userState);
+            });
+        }
+
+        /// <summary>
+        /// Text-printer bill output. ctxtFilename, tnCopies and tnPageSkipPerClient shape the
+        /// printed file. The two bools are passed as they are, despite their gc prefix.
+        /// </summary>
+        public void GetClientBillDosReportAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcClientcode, string tcClientFilter, string tcStartclientname, string tcEndclientname, bool tlStockexchange, string tcDbillCashsettlementfilter, string tcDbillFosettlementfilter, string tcCbillCashsettlementfilter, string tcCbillFosettlementfilter, int tnEntireDates, System.DateTime tdStartDate, System.DateTime tdEndDate, string ctxtFilename, int tnCopies, string gcTelnoFen, string lcReportSelect, bool gcSetupDate, bool gcSetupTime, int tnProductcode, int tnPageSkipPerClient, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(() => {
+                // Like every method in this class, this returns before the output is produced, so
+                // a caller that opens the file right away may find it absent or incomplete.
+                base.Channel.GetClientBillDosReportAsync(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, tnEntireDates, tdStartDate, tdEndDate, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, gcSetupDate, gcSetupTime, tnProductcode, tnPageSkipPerClient, userState);
+            });
+        }
+    }
+}

@@ -1,0 +1,31 @@
+namespace FenraTo.ReportDataProxy {
+    
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.3752.0")]
+    public class getUpFrontMarginCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        public Model.clsZipFile Result {
+            get {
+                return ((Model.clsZipFile)(this.results[0]));
+            }
+        }
+        
+        public string tcXMLFileName {
+            get {
+                return ((string)(this.results[1]));
+            }
+        }
+        
+        public Model.clsZipFile _loclsZipFile {
+            get {
+                return ((Model.clsZipFile)(this.results[2]));
+            }
+        }
+        public getUpFrontMarginCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
+                base(error, cancelled, userState) {
+            this.results = results;
+        }
+    }
+}

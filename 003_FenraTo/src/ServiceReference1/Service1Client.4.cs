@@ -1,0 +1,229 @@
+namespace FenraTo.ServiceReference1 {
+    using System;
+    
+    
+    public partial class Service1Client : System.ServiceModel.ClientBase<Service1>, Service1 {
+        
+        /// <summary>
+        /// Each event forwards add and remove to a backing delegate field, so handlers attach to
+        /// and detach from that field directly. Subscribers are only notified if code that invokes
+        /// the field exists, and removing a handler that was never added leaves the field
+        /// unchanged.
+        /// </summary>
+        public event System.EventHandler<getSettlementmasterCompletedEventArgs> getSettlementmasterCompleted {
+            add { adyj += value; }
+            remove { adyj -= value; }
+        }
+        /// <summary>
+        /// Forwards to the same kind of backing field as getSettlementmasterCompleted. Adding the
+        /// same handler twice makes it run twice when the event is raised.
+        /// </summary>
+        public event System.EventHandler<getsetupparametersCompletedEventArgs> getsetupparametersCompleted {
+            add { adyk += value; }
+            remove { adyk -= value; }
+        }
+        /// <summary>
+        /// Kept separate from LD_SetJobCompleted, so subscribing to one gives no notice for the
+        /// other.
+        /// </summary>
+        public event System.EventHandler<LD_SetJob_CollCompletedEventArgs> LD_SetJob_CollCompleted {
+            add { adyl += value; }
+            remove { adyl -= value; }
+        }
+        public event System.EventHandler<LD_SetJobCompletedEventArgs> LD_SetJobCompleted {
+            add { adym += value; }
+            remove { adym -= value; }
+        }
+        /// <summary>
+        /// The server date arrives only through this event. A handler added after the call has
+        /// finished misses that result.
+        /// </summary>
+        public event System.EventHandler<GetDateCompletedEventArgs> GetDateCompleted {
+            add { adyn += value; }
+            remove { adyn -= value; }
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void getFirmRightsAsync(string p_Error, object userState = null) {
+            // The call runs on a thread-pool task that nobody awaits or observes, so a fault
+            // thrown by the channel is lost and the caller gets no signal on failure or
+            // completion. userState is accepted but never used, and none of the Completed events
+            // declared above is raised here.
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.getFirmRights(p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_KYCDatatableAsync(string p_SQL, string p_UserName, string p_Password, string p_Datastring, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState = null) {
+            // The call returns before the request is sent. Any work that needs the KYC result has
+            // to wait for a completion signal, not for this method to return.
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_KYCDatatable(p_SQL, p_UserName, p_Password, p_Datastring, tcFirmnumber, tcFinancialyear, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_DatatableAsync(byte[] p_value, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_Datatable(p_value, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_DataSetAsync(byte[] p_value, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_DataSet(p_value, p_Error);
+            });
+        }
+        
+        /// <summary>
+        /// The wrapper is named OnlineOffline, but the contract operation it calls is
+        /// LD_Getbrokerage_OnlineOffline, with an underscore. A rename on either side must keep the
+        /// two in step.
+        /// </summary>
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_GetbrokerageOnlineOfflineAsync(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, string tcUserid, string tcUserpass, string lcDataString, string tcFirmnumber, string tcFinancialyear, string lcXmlFileName, string p_Error, string p_Date, object userState = null) {
+            // The thirteen arguments are passed in declaration order. The contract binds them by
+            // position, so reordering same-typed strings such as tcFirmnumber and tcFinancialyear
+            // would not fail to compile; it would send the wrong values.
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_Getbrokerage_OnlineOffline(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tcUserid, tcUserpass, lcDataString, tcFirmnumber, tcFinancialyear, lcXmlFileName, p_Error, p_Date);
+            });
+        }
+        
+        /// <summary>
+        /// Here tcFinancialyear comes before lcDataString and tcFirmnumber, an order that differs
+        /// from the brokerage call. Callers using positional arguments need to follow this
+        /// signature, not the neighbouring ones.
+        /// </summary>
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_GetServicetaxPayableAsync(System.DateTime tdFromdate, System.DateTime tdTodate, string tcScripcharges, string tcTrxCharges, string tcSebifees, string tcMultifirm, string tcUserid, string tcUserpass, string tcFinancialyear, string lcDataString, string tcFirmnumber, string p_Error, string p_Date, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_GetServicetaxPayable(tdFromdate, tdTodate, tcScripcharges, tcTrxCharges, tcSebifees, tcMultifirm, tcUserid, tcUserpass, tcFinancialyear, lcDataString, tcFirmnumber, p_Error, p_Date);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_GetNrifileExportAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBankCode, string tcStartClientCode, string tcEndClientCode, string tcFirmnumber, string tcBankAccount, string tcFileFormat, string tcFinancialyear, int tnUccClientCategory, string tcUserid, string tcUserpass, string lcDataString, string p_Error, string p_Date, int tnExportTerminalcode, int tnConsolidate, int tnClearing, int tnClubpurchasesales, string tcStartFamilyCode, string tcEndFamilyCode, string tcBranchCode, object userState = null) {
+            // Three start/end pairs go through as given: the dates, the client codes and the
+            // family codes. Nothing on the client side checks that a start value is not after its
+            // end value.
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_GetNrifileExport(tdStartdate, tdEnddate, tcBankCode, tcStartClientCode, tcEndClientCode, tcFirmnumber, tcBankAccount, tcFileFormat, tcFinancialyear, tnUccClientCategory, tcUserid, tcUserpass, lcDataString, p_Error, p_Date, tnExportTerminalcode, tnConsolidate, tnClearing, tnClubpurchasesales, tcStartFamilyCode, tcEndFamilyCode, tcBranchCode);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_DalvezoInterfaceAsync(string p_Str, string lcDataString, string P_Msg, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_DalvezoInterface(p_Str, lcDataString, P_Msg);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void DeleteLayoutAsync(string lcSqluser, string lcSQlpassword, int lnReportId, string lcReportName, string lcDataString, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.DeleteLayout(lcSqluser, lcSQlpassword, lnReportId, lcReportName, lcDataString, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void RestoreLayoutAsync(string lcSqluser, string lcSQlpassword, int lnReportId, string lcReportName, string lcDataString, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.RestoreLayout(lcSqluser, lcSQlpassword, lnReportId, lcReportName, lcDataString, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_GetNorkomMastAsync(int tnEntireDate, int tnEntireModified, System.DateTime tdFromDate, System.DateTime tdToDate, int tnEntireBranch, string tcBrcode, int tnEntireRegion, string tcRegCode, string tcFirmnumber, string tcDatastring, string tcUserid, string tcUserpass, string tcFinancialyear, string tcXmlFileName, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_GetNorkomMast(tnEntireDate, tnEntireModified, tdFromDate, tdToDate, tnEntireBranch, tcBrcode, tnEntireRegion, tcRegCode, tcFirmnumber, tcDatastring, tcUserid, tcUserpass, tcFinancialyear, tcXmlFileName, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_NorkomExportAsync(string p_Str, string tcFirmnumber, string lcDataString, string tcUserid, string tcUserpass, string tcFinancialyear, string P_Msg, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_NorkomExport(p_Str, tcFirmnumber, lcDataString, tcUserid, tcUserpass, tcFinancialyear, P_Msg);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void AccruedrealizedAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartvallan, int tnEndvallan, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmnumber, string tcFinancialyear, string tcDatastring, string tcUserid, string tcUserpass, string lcDataString, string tcDatacriteria, string tcExchangeoperation, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.Accruedrealized(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, tdStartdate, tdEnddate, tcFirmnumber, tcFinancialyear, tcDatastring, tcUserid, tcUserpass, lcDataString, tcDatacriteria, tcExchangeoperation, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_PSGLInterfaceAsync(string p_Str, string tcFinancialyear, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_PSGLInterface(p_Str, tcFinancialyear, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_AutoPSGLInterfaceAsync(string p_Str, string tcFinancialyear, string srvSendEmailDet, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_AutoPSGLInterface(p_Str, tcFinancialyear, srvSendEmailDet, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void AutoCashBankAsync(string p_ComionStr, string p_LoginDet, string p_Str, string p_UserName, string p_Password, string lcDataString, string tcFirmnumber, string tcFinancialyear, string p_msg, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.AutoCashBank(p_ComionStr, p_LoginDet, p_Str, p_UserName, p_Password, lcDataString, tcFirmnumber, tcFinancialyear, p_msg);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_PayrequestSaveAsync(string p_ComionStr, string p_Str, string lcDataString, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_PayrequestSave(p_ComionStr, p_Str, lcDataString, tcUserid, tcUserpass, tcFirmnumber, tcFinancialyear, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_SavePayrequestAsync(string lcuploadFileName, int ProductCode, string tcEntryDoneAt, string OptionCalled, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_SavePayrequest(lcuploadFileName, ProductCode, tcEntryDoneAt, OptionCalled);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_Save_ProcessReqAsync(string lcuploadFileName, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_Save_ProcessReq(lcuploadFileName);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void LD_PositionFileExportAsync(string tcDataString, string tcUserid, string tcUserpass, string tcDataCriteria, string tcFirmFilter, System.DateTime tdPOAdate, string tcStockfile, string tcPOAFile, string tcFilePath, string tcFirmnumber, string tcFinancialYear, string tcExportdatafor, int tnPoaSeperateFile, int tnTodelben, int tnPoaseperatefile, int tnIgnoresales, int tnVarmargin, double tnCreditforsalehaircut, string tcVersioncontrol, int tnBranchsort, int tnEntirestock, string tcStockOutputFilename, string tcPoaOutputFilename, int tnExternalpoa, int tnDeducttodayqty, int tnStocklogic, int tnCfshaircut, int tnIpaddress, string tcAppType, string p_Error, Model.clsZipFile toGridVal, int tnLoginFirm, int tnSoftwareprovider, int tnActiveclients, int tnNricfs, int tnHasindicator, int tnProductcontrol, string tcBookType, string tcClientFilter, string tcExchangeCode, int tnIgnoreprovider, string tcSelectedFirms, int tnIgnoreFirm, bool tlMarginacrosscompanies, bool tlPoastockacrosscompanies, bool tlIgnoreprodr, int tnNriclearstocks, int tnIgnorePoabenefitflag, int tnPersonalhaircut, int tnIncludemarginstock, int tnIscollateral, int tnProductenabled, int tnCostaverageprice, int tnIgnoreSebimtfmarginstock, int tnIncludeSebimtfmarginstock, int tnSeperateT1stock, int tnStockbifurcation, int tnGlobalaverageprice, int tnPortfolioprice, int tnPoabankseperatefile, double tnPoabankhaircut, int tnClearstocksfornonpoa, int tnAboveage, int tnVaratcfhaircut, int tnPledgeinvocation, System.DateTime tdTransactiondate, int tnIgnoreofferforbuy, System.DateTime tdTranminusdate, int tnPledgenosell, int tnIncludenonpoa, int tnIgnorecusastocks, int tnIgnoreSebimtf, int tnOnlydefaultproduct, int tnIgnorenriclients, double tnSarsforsalehaircut, System.DateTime tdEndTransactiondate, int tnIncludenonpoafreestocks, int tnProductbreakup, int tnGlobalnetaverage, int tnDeliveryAveragePrice, int tnOnlybencusaccount, int Tplus5stockenabled, int tnFastmethod, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.LD_PositionFileExport(tcDataString, tcUserid, tcUserpass, tcDataCriteria, tcFirmFilter, tdPOAdate, tcStockfile, tcPOAFile, tcFilePath, tcFirmnumber, tcFinancialYear, tcExportdatafor, tnPoaSeperateFile, tnTodelben, tnPoaseperatefile, tnIgnoresales, tnVarmargin, tnCreditforsalehaircut, tcVersioncontrol, tnBranchsort, tnEntirestock, tcStockOutputFilename, tcPoaOutputFilename, tnExternalpoa, tnDeducttodayqty, tnStocklogic, tnCfshaircut, tnIpaddress, tcAppType, p_Error, toGridVal, tnLoginFirm, tnSoftwareprovider, tnActiveclients, tnNricfs, tnHasindicator, tnProductcontrol, tcBookType, tcClientFilter, tcExchangeCode, tnIgnoreprovider, tcSelectedFirms, tnIgnoreFirm, tlMarginacrosscompanies, tlPoastockacrosscompanies, tlIgnoreprodr, tnNriclearstocks, tnIgnorePoabenefitflag, tnPersonalhaircut, tnIncludemarginstock, tnIscollateral, tnProductenabled, tnCostaverageprice, tnIgnoreSebimtfmarginstock, tnIncludeSebimtfmarginstock, tnSeperateT1stock, tnStockbifurcation, tnGlobalaverageprice, tnPortfolioprice, tnPoabankseperatefile, tnPoabankhaircut, tnClearstocksfornonpoa, tnAboveage, tnVaratcfhaircut, tnPledgeinvocation, tdTransactiondate, tnIgnoreofferforbuy, tdTranminusdate, tnPledgenosell, tnIncludenonpoa, tnIgnorecusastocks, tnIgnoreSebimtf, tnOnlydefaultproduct, tnIgnorenriclients, tnSarsforsalehaircut, tdEndTransactiondate, tnIncludenonpoafreestocks, tnProductbreakup, tnGlobalnetaverage, tnDeliveryAveragePrice, tnOnlybencusaccount, Tplus5stockenabled, tnFastmethod);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void AuditmenuAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnSelectioncriteria, string tcOperator, string tcFirmnumber, string tcFinancialyear, string tcDatastring, string p_UserName, string p_Password, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.Auditmenu(tdStartdate, tdEnddate, tnSelectioncriteria, tcOperator, tcFirmnumber, tcFinancialyear, tcDatastring, p_UserName, p_Password, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void AuditdatabaseAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.Auditdatabase(tdStartdate, tdEnddate, tcOperator, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, p_Error);
+            });
+        }
+        
+        [System.Diagnostics.DebuggerStepThroughAttribute()]
+        public void AuditBranchMasterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, string tcDatastring, int tnSelectioncriteria, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                base.Channel.AuditBranchMaster(tdStartdate, tdEnddate, tcOperator, tcDatastring, tnSelectioncriteria, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, p_Error);
+            });
+        }
+    }
+}

@@ -1,0 +1,9 @@
+using AppControls;
+
+namespace FenraTo.SystemSupport.ImportDataFile
+{
+    public partial class ImportExchange : BaseControl, IBaseControl
+    {
+        private bool _isLoaded;
+    }
+}

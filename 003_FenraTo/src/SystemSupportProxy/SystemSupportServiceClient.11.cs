@@ -1,0 +1,499 @@
+using System;
+using System.ServiceModel;
+using System.Threading.Tasks;
+using System.Windows;
+using Model;
+using TalteTra;
+
+namespace FenraTo.SystemSupportProxy {
+    /// <summary>
+    /// Serves as a proxy to the SystemSupportService
+    /// </summary>
+    public partial class SystemSupportServiceClient : ClientBase<SystemSupportService>, SystemSupportService
+    {
+        /// <summary>
+        /// Starts the margin calculation on a background task and returns at once. The caller gets
+        /// no result, no completion signal and no error. All 56 values are passed by position to
+        /// the synchronous call, and many of them share a type (int flags, DateTime dates, string
+        /// codes). Two swapped arguments of the same type still compile and send wrong data, so a
+        /// new parameter must go in the same place in both signatures.
+        /// </summary>
+        public void globalposmargincalcAsync(System.DateTime tdMarketdate, int tnDatasessionid, string tcNsefocode, string tcMcxcurcode, string tcNsecurcode, string tcBsefocode, System.DateTime tdIllstartdate, System.DateTime tdTransactiondate, System.DateTime tdFinancedate, int tnSettlement, string tcBackend, int tnBenstocks, int tnLasPoastock, System.DateTime tdPoadate, System.DateTime tdBentopooldate, System.DateTime tdBentopoolenddate, string tcXmlmarginfile, int tnEnablerules, string tcFilepath, int tnPoamovement, string tcMcxfocode, int tnEntireclients, string tcBsecurcode, int tnClearbalance, int tnMasterstockposition, int tnBentopoolactualcr, System.DateTime tdMtmfinancedate, string tcMcxcomexchange, string tcNcdexcomexchange, string tcNmceexchange, int tnApplybouncedebit, System.DateTime tdMargincrdate, int tnIgnorespan, int tnFamilymargincredit, int tnPersonalpoastocks, int tnExcludecashmargin, System.DateTime tdMargincr1date, int tnNetMtmcredit, int tnExcludeSebimtf, string tcIcexexchangecode, System.DateTime tdTplus1date, int tnApplyCommoditylogic, string tcBsecomexchange, string tcNsecomexchange, int tnIgnorecusaaccount, string tcBsecashexchange, string tcNsecashexchange, int tnPledgeinvocation, System.DateTime tdMtmplus2financedate, int tnIncludet1credit, System.DateTime tdTranminus2date, System.DateTime tdTranminus1date, System.DateTime tdTranminus3date, int tnFullEarlypayincredit, int tnExcludefomargin, int tnIgnoremarginbenefit, object userState = null) {
+            // Task.Factory.StartNew uses the current task scheduler, not always the thread pool.
+            // If this is called from a task running on another scheduler, the service call runs
+            // there too.
+            Task.Factory.StartNew(() => {
+                try {
+                    globalposmargincalc(tdMarketdate, tnDatasessionid, tcNsefocode, tcMcxcurcode, tcNsecurcode, tcBsefocode, tdIllstartdate, tdTransactiondate, tdFinancedate, tnSettlement, tcBackend, tnBenstocks, tnLasPoastock, tdPoadate, tdBentopooldate, tdBentopoolenddate, tcXmlmarginfile, tnEnablerules, tcFilepath, tnPoamovement, tcMcxfocode, tnEntireclients, tcBsecurcode, tnClearbalance, tnMasterstockposition, tnBentopoolactualcr, tdMtmfinancedate, tcMcxcomexchange, tcNcdexcomexchange, tcNmceexchange, tnApplybouncedebit, tdMargincrdate, tnIgnorespan, tnFamilymargincredit, tnPersonalpoastocks, tnExcludecashmargin, tdMargincr1date, tnNetMtmcredit, tnExcludeSebimtf, tcIcexexchangecode, tdTplus1date, tnApplyCommoditylogic, tcBsecomexchange, tcNsecomexchange, tnIgnorecusaaccount, tcBsecashexchange, tcNsecashexchange, tnPledgeinvocation, tdMtmplus2financedate, tnIncludet1credit, tdTranminus2date, tdTranminus1date, tdTranminus3date, tnFullEarlypayincredit, tnExcludefomargin, tnIgnoremarginbenefit);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+
+        /// <summary>
+        /// Starts the margin export in the background and returns before any file is written. The
+        /// call is built only from positional arguments, many of them adjacent strings of the same
+        /// shape (exchange, margin file, xml file). A mix-up of two of them compiles and exports to
+        /// the wrong file or exchange.
+        /// </summary>
+        public void marginexportAsync(string tcMtmrepxmlfile, string tcNsefoxmlfile, string tcNsecurxmlfile, string tcMcxcurxmlfile, string tcBsefxmlfile, string tcMcxfoxmlfile, string tcNsemarginfile, string tcNsecurmarginfile, string tcMcxcurmarginfile, string tcBsefmarginfile, string tcNseexchange, string tcNsecurexchange, string tcMcxcurexchange, string tcBsefexchange, System.DateTime tdTransactiondate, string tcMcxcapexchange, string tcMcxcapmarginfile, int tnDatasessionid, string tcFilepath, string tcBackend, string tcBsecurxmlfile, string tcBsecurcode, string tcBsecurmarginfile, string tcMcxcomexchange, string tcMcxcommarginfile, string tcMcxcomxmlfile, string tcNcdexexchange, string tcNcdexmarginfile, string tcNcdexxmlfile, string tcNmceexchange, string tcNmceexchangefile, string tcNmcexmlfile, string NcdxHeader, string tcIcexexchange, string tcIcexexchangefile, string Icexheader, string NmceHeader, int tnEntireclients, int tnSettlement, int tnIncludecollformtm, string tcNsecomexchange, string tcNsecomexchangefile, string tcBsecomexchange, string tcBsecomexchangefile, string tcNsecashexchange, string tcNsecashexchangefile, string tcBsecashexchange, string tcBsecashexchangefile, object userState = null) {
+            Task.Factory.StartNew(() => {
+                // The lambda captures the parameters, so the call sees the values as they were
+                // when this method was entered.
+                try {
+                    marginexport(tcMtmrepxmlfile, tcNsefoxmlfile, tcNsecurxmlfile, tcMcxcurxmlfile, tcBsefxmlfile, tcMcxfoxmlfile, tcNsemarginfile, tcNsecurmarginfile, tcMcxcurmarginfile, tcBsefmarginfile, tcNseexchange, tcNsecurexchange, tcMcxcurexchange, tcBsefexchange, tdTransactiondate, tcMcxcapexchange, tcMcxcapmarginfile, tnDatasessionid, tcFilepath, tcBackend, tcBsecurxmlfile, tcBsecurcode, tcBsecurmarginfile, tcMcxcomexchange, tcMcxcommarginfile, tcMcxcomxmlfile, tcNcdexexchange, tcNcdexmarginfile, tcNcdexxmlfile, tcNmceexchange, tcNmceexchangefile, tcNmcexmlfile, NcdxHeader, tcIcexexchange, tcIcexexchangefile, Icexheader, NmceHeader, tnEntireclients, tnSettlement, tnIncludecollformtm, tcNsecomexchange, tcNsecomexchangefile, tcBsecomexchange, tcBsecomexchangefile, tcNsecashexchange, tcNsecashexchangefile, tcBsecashexchange, tcBsecashexchangefile);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// OptionName defaults to the empty string when omitted. The exchange details the call
+        /// returns are discarded.
+        /// </summary>
+        public void GetExchangeDetailsAsync(System.DateTime ldTranDate, string OptionName = "", object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    GetExchangeDetails(ldTranDate, OptionName);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// Runs the beneficiary upload for the given file in the background. Errors are not
+        /// reported to the caller.
+        /// </summary>
+        public void GetBenuploadAsync(string tcXmlfile, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    GetBenupload(tcXmlfile);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// The list the call returns is discarded, so this only causes a round trip to the service.
+        /// </summary>
+        public void GetBenDPlistAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    GetBenDPlist();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// The list is captured by reference, not copied. If the caller changes _listExch before
+        /// the background call reads it, the service may get the changed contents.
+        /// </summary>
+        public void ExecubentoclientAsync(string tcXmlfile, System.Collections.Generic.List<Model.BenExchlist> _listExch, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    Execubentoclient(tcXmlfile, _listExch);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// objlstbenup is captured by reference, just like the list passed to
+        /// ExecubentoclientAsync. The caller should leave it unchanged until the call has had time
+        /// to run.
+        /// </summary>
+        public void SaveInvalidBenfecRecAsync(System.Collections.Generic.List<Model.Beneficiaryupload> objlstbenup, string lcOption, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    SaveInvalidBenfecRec(objlstbenup, lcOption);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// The outcome of the client code check is discarded. A caller needing the answer must use
+        /// CheckClientCode directly.
+        /// </summary>
+        public void CheckClientCodeAsync(string tcClientcode, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    CheckClientCode(tcClientcode);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void GetCompDetailsAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    GetCompDetails();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void getUserDetailsAsync(string lcRole, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getUserDetails(lcRole);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void getRoleGridDetailsAsync(string lcRole, string OpType, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getRoleGridDetails(lcRole, OpType);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// RoleList is a byte array captured by reference. Writing to it after this returns can
+        /// change what the background call sends. Password and confirmation values are forwarded as
+        /// given; this method does no checks of its own.
+        /// </summary>
+        public void ExProcMenuLvlSecAsync(byte[] RoleList, string UserAction, string lcUsername, string lcPassword, string lcConfPassword, string lcProfile, string icpasswordexpire, string iclocked, string icadmin, string lcResetPass, string lcMobile, string lcEmailId, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    ExProcMenuLvlSec(RoleList, UserAction, lcUsername, lcPassword, lcConfPassword, lcProfile, icpasswordexpire, iclocked, icadmin, lcResetPass, lcMobile, lcEmailId);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// Menu data is sent as one string, UserMenu, in the format the service expects. This
+        /// method does not build or check it.
+        /// </summary>
+        public void UpdateInsertMenusAsync(string UserMenu, string lcoperatorName, string lcFirm, string OptionType, string tcoptionname, int allowclient, int allowusr2save, int regloginno, string regedno, string deviceinfo, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    UpdateInsertMenus(UserMenu, lcoperatorName, lcFirm, OptionType, tcoptionname, allowclient, allowusr2save, regloginno, regedno, deviceinfo);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void getDPIDdetailsAsync(string lcOptionName, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getDPIDdetails(lcOptionName);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// The flag parameters here are ints, passed straight through in order. The value date and
+        /// file names reach PoaBenimpo unchanged.
+        /// </summary>
+        public void PoaBenimpoAsync(System.DateTime tdValuedate, string tcDepository, string tcFilename, string tcPoacode, string strOptionName, string strPOAFileType, int inignoreholidays, int innsdledpm, string lccmainfilename, int lnPersonalFee, string cMarginFileName, string tcMailMarginFileName, int inintraday, int nIgnoreinactive, int inindp37file, int nIgnorenonpoa, int inIncludesaturday, int SpeedECSV, int SHCILNSDLPledge, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    PoaBenimpo(tdValuedate, tcDepository, tcFilename, tcPoacode, strOptionName, strPOAFileType, inignoreholidays, innsdledpm, lccmainfilename, lnPersonalFee, cMarginFileName, tcMailMarginFileName, inintraday, nIgnoreinactive, inindp37file, nIgnorenonpoa, inIncludesaturday, SpeedECSV, SHCILNSDLPledge);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void getGroupDetailsAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getGroupDetails();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void getMenuRoleDetailsAsync(string tcGroupID, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getMenuRoleDetails(tcGroupID);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// GroupMenuRole is an opaque string forwarded unchanged. UserAction picks the operation on
+        /// the service side.
+        /// </summary>
+        public void UpdateInsertGroupAsync(string GroupMenuRole, string lcGroupID, string lcGroupName, string lcProfile, string lcSoftwareType, string UserAction, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    UpdateInsertGroup(GroupMenuRole, lcGroupID, lcGroupName, lcProfile, lcSoftwareType, UserAction);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void getUserGroupRoleDetailsAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getUserGroupRoleDetails();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// All date fields here are strings and are forwarded unparsed. lnMobile is a double, so a
+        /// number with many digits can lose precision before it reaches the service.
+        /// </summary>
+        public void UserDetailsUpdateAsync(string lcUserID, string lcUserName, string lcDepartment, string lcPassExpired, string lcPassword, string lcGroupID, string lcLock, string lcBranch, string lcPSID, string lcEmailID, string lcLoginStatus, string lcUserIDStatus, string ldFromDate, string ldToDate, string lcProfileName, string UserAction, string lcFirm, double lnMobile, string lcDormant, string ldDormantdate, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    UserDetailsUpdate(lcUserID, lcUserName, lcDepartment, lcPassExpired, lcPassword, lcGroupID, lcLock, lcBranch, lcPSID, lcEmailID, lcLoginStatus, lcUserIDStatus, ldFromDate, ldToDate, lcProfileName, UserAction, lcFirm, lnMobile, lcDormant, ldDormantdate);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void getUserAprrovDetailsAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getUserAprrovDetails();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// UserlvlAppro is forwarded unchanged. There is no signal when the approval update
+        /// finishes.
+        /// </summary>
+        public void UpdateUserApprovalAsync(string UserlvlAppro, string tcOptionName, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    UpdateUserApproval(UserlvlAppro, tcOptionName);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void getGroupApprovDetailsAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getGroupApprovDetails();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// The filter strings are forwarded as given and are not escaped or checked here.
+        /// </summary>
+        public void GetSearchClientforUccAsync(string tcfirmfilter, string tcFiletrcond, string tcBranchFilter, string tcSubmainstring, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    GetSearchClientforUcc(tcfirmfilter, tcFiletrcond, tcBranchFilter, tcSubmainstring);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void GetfirmDetAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    GetfirmDet();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void GetBranchAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    GetBranch();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void GetExchforUCCAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    GetExchforUCC();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// The response file path is forwarded as text. The file is read on the service side, if at
+        /// all, after this method has already returned.
+        /// </summary>
+        public void UpdateUccresponceAsync(string tcFirmnumber, string tcExchOperation, string tcResponcefile, bool tlKraucc, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    UpdateUccresponce(tcFirmnumber, tcExchOperation, tcResponcefile, tlKraucc);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// Starts the client registration export query in the background. tlEntiredate,
+        /// tlModifiedDate, tdStartdate and tdEnddate are forwarded as given, and this method
+        /// applies no range check. Because no result comes back, the selected clients are never
+        /// seen by the caller.
+        /// </summary>
+        public void getUccClientAsync(string tcExchcode, int tnCompulsoryBank, int tnOnlyUnexportedClients, int tnIgnoreInActiveclient, int tnExportOnlyPan, int tnEntireclient, string tcStartClient, string tcEndclient, int tnentirebranch, string tcStartBranch, string tcOpeningDatecriteria, bool tlEntiredate, bool tlModifiedDate, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcfirmnumber, string tcExchOperation, bool tlCashsegment, bool tlKraucc, int tnBulkemailmobile, int tnCommodityItemsTradingstatus, int tnBulkIncome, int tnAccountclosure, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getUccClient(tcExchcode, tnCompulsoryBank, tnOnlyUnexportedClients, tnIgnoreInActiveclient, tnExportOnlyPan, tnEntireclient, tcStartClient, tcEndclient, tnentirebranch, tcStartBranch, tcOpeningDatecriteria, tlEntiredate, tlModifiedDate, tdStartdate, tdEnddate, tcfirmnumber, tcExchOperation, tlCashsegment, tlKraucc, tnBulkemailmobile, tnCommodityItemsTradingstatus, tnBulkIncome, tnAccountclosure);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// _mlist is captured by reference and read later on the background task. The 26 positional
+        /// arguments include long runs of int flags, so they must keep the exact order of
+        /// Excecuteproc.
+        /// </summary>
+        public void ExcecuteprocAsync(string tcXmlfile, int tnSelectiveclient, int tnOnlyUnexported, int tnOnlyPAN, int tnEntireBranch, string tcBranchcode, string tcStartClient, string tcEndClient, int tnBatchnumber, int tnIgnoreInactivecl, int tnCompulsorybank, int tnBulkModification, int tnClearExportedcl, int tncashorderivative, int tnonlyModified, int tnBankBranch, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnBulkEmailmobilemodification, int tnUIDUpdation, int tnCommodityItemsTradingstatus, bool tbAPIlink, System.Collections.Generic.List<Model.tblld> _mlist, int tnBulkIncome, int tnAccountclosure, int tnBseCustodian, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    Excecuteproc(tcXmlfile, tnSelectiveclient, tnOnlyUnexported, tnOnlyPAN, tnEntireBranch, tcBranchcode, tcStartClient, tcEndClient, tnBatchnumber, tnIgnoreInactivecl, tnCompulsorybank, tnBulkModification, tnClearExportedcl, tncashorderivative, tnonlyModified, tnBankBranch, tdStartdate, tdEnddate, tnBulkEmailmobilemodification, tnUIDUpdation, tnCommodityItemsTradingstatus, tbAPIlink, _mlist, tnBulkIncome, tnAccountclosure, tnBseCustodian);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void getProfileDetailsAsync(string Appru, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getProfileDetails(Appru);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// The profile limits arrive as strings, except lnminpswlength, and are passed through
+        /// unparsed.
+        /// </summary>
+        public void ProfileDetailsUpdateAsync(string lcprofileid, string lcfaillogattempt, string lcpwdlifetime, string lcpwdreusetime, string lcpwdreusemax, string lcpwdlocktime, string lcpwdgracetime, string lcapproved, int lnminpswlength, string lcconcurrentsession, string UserAction, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    ProfileDetailsUpdate(lcprofileid, lcfaillogattempt, lcpwdlifetime, lcpwdreusetime, lcpwdreusemax, lcpwdlocktime, lcpwdgracetime, lcapproved, lnminpswlength, lcconcurrentsession, UserAction);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void getExchangeSecurityCodeAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    getExchangeSecurityCode();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// tlOnlyFile and the other options are forwarded in the order Myportfoliotransfer declares
+        /// them. Completion is not reported back.
+        /// </summary>
+        public void MyportfoliotransferAsync(int tnTrfsettlement, int tnOnlyPortclient, string tcExportcriteria, string tcExchangecode, string tcMethod, int tnInternalcodecompare, bool tlOnlyFile, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    Myportfoliotransfer(tnTrfsettlement, tnOnlyPortclient, tcExportcriteria, tcExchangecode, tcMethod, tnInternalcodecompare, tlOnlyFile);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// DtFrom and DtTo are forwarded in that order. This method does not check that DtFrom
+        /// comes before DtTo.
+        /// </summary>
+        public void UserReportDeatailsAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    UserReportDeatails(ChkDate, DtFrom, DtTo);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        public void GroupProfileReportDetailsAsync(object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    GroupProfileReportDetails();
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// Same shape as UserReportDeatailsAsync: the date range is forwarded as given and the
+        /// report data is discarded.
+        /// </summary>
+        public void AuditProfileDetailsAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    AuditProfileDetails(ChkDate, DtFrom, DtTo);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+        
+        /// <summary>
+        /// The audit report results are discarded, like the other report calls in this class.
+        /// </summary>
+        public void UserAuditRepDeatailsAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState = null) {
+            Task.Factory.StartNew(() => {
+                try {
+                    UserAuditRepDeatails(ChkDate, DtFrom, DtTo);
+                } catch (Exception ex) {
+                    return;
+                }
+              });
+        }
+    }
+}

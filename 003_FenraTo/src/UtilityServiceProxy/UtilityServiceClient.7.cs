@@ -1,0 +1,168 @@
+#pragma warning disable 1591
+
+namespace FenraTo.UtilityServiceProxy {
+    
+    public partial class UtilityServiceClient {
+        
+        /// <summary>
+        /// Lock-free subscribe: builds a new invocation list from the snapshot and publishes it
+        /// only if the field still holds that snapshot, so two threads adding at once cannot lose
+        /// either handler. Delegates are immutable, so readers holding the old list never see a
+        /// half-built one.
+        /// </summary>
+        private static void AddCompletedHandler<TArgs>(ref System.EventHandler<TArgs> handlers, System.EventHandler<TArgs> value) {
+            System.EventHandler<TArgs> current = handlers;
+            System.EventHandler<TArgs> expected;
+            do {
+                expected = current;
+                // Combine with a null field simply yields value, so the first subscriber needs no
+                // special case; adding the same handler twice puts it in the list twice and it
+                // will run twice.
+                System.EventHandler<TArgs> combined = (System.EventHandler<TArgs>)System.Delegate.Combine(expected, value);
+                // CompareExchange returns the value it found; if that differs from the snapshot,
+                // another thread changed the field in between, and the loop retries with that
+                // newer value instead of overwriting it.
+                current = System.Threading.Interlocked.CompareExchange(ref handlers, combined, expected);
+            } while (current != expected);
+        }
+
+        /// <summary>
+        /// Mirror of the add path with the same retry loop, so a removal racing an add neither
+        /// drops the other thread's handler nor leaves the removed one behind.
+        /// </summary>
+        private static void RemoveCompletedHandler<TArgs>(ref System.EventHandler<TArgs> handlers, System.EventHandler<TArgs> value) {
+            System.EventHandler<TArgs> current = handlers;
+            System.EventHandler<TArgs> expected;
+            do {
+                expected = current;
+                // Remove drops only the last occurrence of value; a handler subscribed twice needs
+                // two removals. Removing one that is not subscribed leaves the list unchanged, and
+                // removing the only handler sets the field back to null.
+                System.EventHandler<TArgs> remaining = (System.EventHandler<TArgs>)System.Delegate.Remove(expected, value);
+                current = System.Threading.Interlocked.CompareExchange(ref handlers, remaining, expected);
+            } while (current != expected);
+        }
+        
+        /// <summary>
+        /// Every event below routes through the same helpers with its own backing field, so each
+        /// completed notice keeps an independent subscriber list. Pairing an event with the wrong
+        /// field would deliver one call's results to another call's listeners.
+        /// </summary>
+        public event System.EventHandler<BseAuctionFileTransferCompletedEventArgs> BseAuctionFileTransferCompleted {
+            // The field is passed by ref so the helper swaps this event's own list, not a copy.
+            add { AddCompletedHandler(ref aejm, value); }
+            remove { RemoveCompletedHandler(ref aejm, value); }
+        }
+
+        public event System.EventHandler<getReversepaymentdetCompletedEventArgs> getReversepaymentdetCompleted {
+            add { AddCompletedHandler(ref aejn, value); }
+            remove { RemoveCompletedHandler(ref aejn, value); }
+        }
+
+        public event System.EventHandler<ExportReversepaymentCompletedEventArgs> ExportReversepaymentCompleted {
+            add { AddCompletedHandler(ref aejo, value); }
+            remove { RemoveCompletedHandler(ref aejo, value); }
+        }
+
+        public event System.EventHandler<GetMasterdetCompletedEventArgs> GetMasterdetCompleted {
+            add { AddCompletedHandler(ref aejp, value); }
+            remove { RemoveCompletedHandler(ref aejp, value); }
+        }
+
+        public event System.EventHandler<UpdatereversalpayreqCompletedEventArgs> UpdatereversalpayreqCompleted {
+            add { AddCompletedHandler(ref aejq, value); }
+            remove { RemoveCompletedHandler(ref aejq, value); }
+        }
+
+        public event System.EventHandler<GetDealerclmappingCompletedEventArgs> GetDealerclmappingCompleted {
+            add { AddCompletedHandler(ref aejr, value); }
+            remove { RemoveCompletedHandler(ref aejr, value); }
+        }
+
+        public event System.EventHandler<InvclientParticipantcodeCompletedEventArgs> InvclientParticipantcodeCompleted {
+            add { AddCompletedHandler(ref aejs, value); }
+            remove { RemoveCompletedHandler(ref aejs, value); }
+        }
+
+        public event System.EventHandler<InvautoSqroffenabledCompletedEventArgs> InvautoSqroffenabledCompleted {
+            add { AddCompletedHandler(ref aejt, value); }
+            remove { RemoveCompletedHandler(ref aejt, value); }
+        }
+
+        public event System.EventHandler<InvclientsegmentenabledCompletedEventArgs> InvclientsegmentenabledCompleted {
+            add { AddCompletedHandler(ref aeju, value); }
+            remove { RemoveCompletedHandler(ref aeju, value); }
+        }
+
+        public event System.EventHandler<btstinfoCompletedEventArgs> btstinfoCompleted {
+            add { AddCompletedHandler(ref aejv, value); }
+            remove { RemoveCompletedHandler(ref aejv, value); }
+        }
+
+        public event System.EventHandler<NowinactiveclientCompletedEventArgs> NowinactiveclientCompleted {
+            add { AddCompletedHandler(ref aejw, value); }
+            remove { RemoveCompletedHandler(ref aejw, value); }
+        }
+
+        public event System.EventHandler<NowclearassignCompletedEventArgs> NowclearassignCompleted {
+            add { AddCompletedHandler(ref aejx, value); }
+            remove { RemoveCompletedHandler(ref aejx, value); }
+        }
+
+        public event System.EventHandler<getDelBillCompletedEventArgs> getDelBillCompleted {
+            add { AddCompletedHandler(ref aejy, value); }
+            remove { RemoveCompletedHandler(ref aejy, value); }
+        }
+
+        public event System.EventHandler<ExpDelDetailsCompletedEventArgs> ExpDelDetailsCompleted {
+            add { AddCompletedHandler(ref aejz, value); }
+            remove { RemoveCompletedHandler(ref aejz, value); }
+        }
+
+        public event System.EventHandler<ExportClientAsianFilesCompletedEventArgs> ExportClientAsianFilesCompleted {
+            add { AddCompletedHandler(ref aeka, value); }
+            remove { RemoveCompletedHandler(ref aeka, value); }
+        }
+
+        public event System.EventHandler<getBTSTDetailsCompletedEventArgs> getBTSTDetailsCompleted {
+            add { AddCompletedHandler(ref aekb, value); }
+            remove { RemoveCompletedHandler(ref aekb, value); }
+        }
+
+        public event System.EventHandler<GetFTDealerMastersCompletedEventArgs> GetFTDealerMastersCompleted {
+            add { AddCompletedHandler(ref aekc, value); }
+            remove { RemoveCompletedHandler(ref aekc, value); }
+        }
+
+        public event System.EventHandler<GetCreditDetailsMasterCompletedEventArgs> GetCreditDetailsMasterCompleted {
+            add { AddCompletedHandler(ref aekd, value); }
+            remove { RemoveCompletedHandler(ref aekd, value); }
+        }
+
+        public event System.EventHandler<ExportCreditDetailsCompletedEventArgs> ExportCreditDetailsCompleted {
+            add { AddCompletedHandler(ref aeke, value); }
+            remove { RemoveCompletedHandler(ref aeke, value); }
+        }
+
+        public event System.EventHandler<getMarketRateCompletedEventArgs> getMarketRateCompleted {
+            add { AddCompletedHandler(ref aekf, value); }
+            remove { RemoveCompletedHandler(ref aekf, value); }
+        }
+
+        public event System.EventHandler<UpdateCheckSQLCompletedEventArgs> UpdateCheckSQLCompleted {
+            add { AddCompletedHandler(ref aekg, value); }
+            remove { RemoveCompletedHandler(ref aekg, value); }
+        }
+
+        public event System.EventHandler<getClientlisttableCompletedEventArgs> getClientlisttableCompleted {
+            add { AddCompletedHandler(ref aekh, value); }
+            remove { RemoveCompletedHandler(ref aekh, value); }
+        }
+
+        public event System.EventHandler<getUnregisteredSubBrokDetailsCompletedEventArgs> getUnregisteredSubBrokDetailsCompleted {
+            add { AddCompletedHandler(ref aeki, value); }
+            remove { RemoveCompletedHandler(ref aeki, value); }
+        }
+    }
+}
+#pragma warning restore 1591

@@ -1,0 +1,11 @@
+using DevExpress.Xpf.Ribbon;
+
+namespace AppControls
+{
+    /// <summary>
+    /// Backstage button item with no added behaviour.
+    /// </summary>
+    public class BackStageTabButton : BackstageButtonItem
+    {
+    }
+}

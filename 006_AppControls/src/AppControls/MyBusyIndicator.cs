@@ -1,0 +1,8 @@
+using Xceed.Wpf.Toolkit;
+
+namespace AppControls
+{
+    public class MyBusyIndicator : BusyIndicator
+    {
+    }
+}

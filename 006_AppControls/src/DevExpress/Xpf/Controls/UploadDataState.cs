@@ -1,0 +1,12 @@
+namespace DevExpress.Xpf.Controls
+{
+    /// <summary>
+    /// Normal is zero and is the starting state before any upload.
+    /// </summary>
+    public enum UploadDataState
+    {
+        Normal,
+        Uploading,
+        Uploaded
+    }
+}

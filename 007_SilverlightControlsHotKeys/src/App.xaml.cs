@@ -1,0 +1,8 @@
+using System.Windows;
+
+namespace Silverlight.Controls.HotKeys
+{
+    public partial class App : Application
+    {
+    }
+}
