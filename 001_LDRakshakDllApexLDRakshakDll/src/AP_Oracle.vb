@@ -64,4 +64,13 @@ Public Class AP_Oracle
         Dim ob As Object = Activator.CreateInstance(ass.GetType("Oracle.DataAccess.Client.OracleParameter", True))
         Return ob
     End Function
+
+    Public Shared Function OraDataAdapter(SqlText As String, ConnectionString As String)
+        Dim ass As Reflection.Assembly = GetAssemblyODPNet()
+        Dim t As Type = ass.GetType("Oracle.DataAccess.Client.OracleDataAdapter", True)
+        Dim p As Object() = New Object() {SqlText, ConnectionString}
+        ' Binds to the constructor overload taking the select text and the connection string.
+        Dim ob As Object = Activator.CreateInstance(t, p)
+        Return ob
+    End Function
 End Class

@@ -1,0 +1,8 @@
+// Stand-in for Oracle.DataAccess.Client.OracleCommand (ODP.NET is not served here): AP_Oracle creates it,
+// and nothing in the suite uses a member of it.
+namespace Oracle.DataAccess.Client
+{
+    public sealed class OracleCommand
+    {
+    }
+}
