@@ -1,0 +1,8 @@
+using System.Windows;
+
+namespace LoaderDemo
+{
+    public partial class App : Application
+    {
+    }
+}
