@@ -273,7 +273,7 @@ namespace Silverlight.Controls.HotKeys
             else if (waitForHotKey && Keyboard.Modifiers == ModifierKeys.None)
             {
                 if (e.Key != Key.Enter && e.Key != Key.Escape)
-                    CurrentText += ((char)e.Key).ToString();
+                    CurrentText += new KeyConverter().ConvertToString(e.Key);
                 // This query is lazy and is re-evaluated on every Count() or foreach. Shorter
                 // shortcuts are visited first, so for "A" and "AB" the hint "A" is handled before
                 // "AB".
