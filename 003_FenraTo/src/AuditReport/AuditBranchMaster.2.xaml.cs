@@ -5,8 +5,7 @@ using System.Windows.Controls;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Docking;
 using FenraTo.MISReportProxy;
-using Model = LDMain.Model;
-using LDMain.Helpers;
+using AppControls.Helpers;
 using FenraTo.LDErrorWriter;
 using DevExpress.Xpf.Grid;
 using TalteTra;
@@ -19,7 +18,6 @@ using DevExpress.XtraCharts;
 using FenraTo.DayToDayProxy;
 using DevExpress.XtraPrinting;
 using FenraTo.MasterProxy;
-using LDMain.NewReportsParameterView;
 using System.Windows.Forms;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.NavBar;
@@ -27,8 +25,6 @@ using Xceed.Wpf.Toolkit;
 using Xceed.Wpf.Toolkit.Primitives;
 using System.Reflection;
 using Xceed.Wpf.Toolkit.Core.Utilities;
-using AuditReports.BranchReports;
-using AuditReports;
 
 namespace FenraTo.AuditReport
 {

@@ -23,9 +23,9 @@ using FenraTo;
 using FenraTo.Common;
 using FenraTo.LDErrorWriter;
 using FenraTo.AuditReport;
-using LDMain.Serialization;
+using Serialization;
 using AppControls;
-using LDMain.Model;
+using Model;
 using FenraTo.AddonProxy;
 using FenraTo.ServiceProxy;
 #endregion

@@ -2,7 +2,6 @@ using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using AldeRia.bll;
 using Model;
 using System;
 using System.Collections.Generic;

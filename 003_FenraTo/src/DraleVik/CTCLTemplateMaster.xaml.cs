@@ -5,7 +5,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.DataPager;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo;
 using FenraTo.AddonProxy;
 using FenraTo.CustomControl;

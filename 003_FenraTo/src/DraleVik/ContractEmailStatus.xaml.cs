@@ -1,4 +1,3 @@
-using AldeRia.bll;
 using System.Windows;
 using System.Windows.Controls;
 

@@ -13,7 +13,6 @@ using DevExpress.Xpf.Grid.LookUp;
 using Model;
 using AppControls;
 using System.ComponentModel;
-using LDAddon.Helpers;
 using System.IO;
 
 

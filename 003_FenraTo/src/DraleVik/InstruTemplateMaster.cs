@@ -4,7 +4,6 @@ using System.Windows.Controls;
 using System.Windows.Markup;
 using DevExpress.Xpf.Core;
 using DevExpress.XtraPrinting;
-using SolvoRa.Report.Keystone;
 using DevExpress.Xpf.Grid;
 
 
@@ -42,7 +41,7 @@ namespace FenraTo.DraleVik
             {
                 // A failure stops the loop. Rows before the failing one stay changed, and the
                 // checkbox keeps its new state.
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -57,7 +56,7 @@ namespace FenraTo.DraleVik
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion

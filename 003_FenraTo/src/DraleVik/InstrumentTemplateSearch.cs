@@ -5,16 +5,11 @@ using System.Windows.Controls;
 using System.Windows.Markup;
 using AppControls;
 using Model;
-using AldeRia;
 using FenraTo.AddonProxy;
-using FenraTo.DeCompressionProvider;
-using FenraTo.EvnoNia;
-using FenraTo.ServiceProvider;
+using FenraTo.LDErrorWriter;
 using System.Windows.Media.Animation;
 using DevExpress.XtraReports.UI;
-using SolvoRa.Report.Keystone;
 using DevExpress.XtraReports.Parameters;
-using SolvoRa.Report.Keystone.TemplateReport;
 
 
 namespace FenraTo.DraleVik

@@ -10,7 +10,6 @@ using FenraTo.Import;
 using FenraTo.MainReport.ChequePrintout;
 using FenraTo.MasterProxy;
 using Model;
-using Model.AddonModel;
 using System;
 using System.Collections.Generic;
 using System.Data;

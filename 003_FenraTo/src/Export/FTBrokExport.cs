@@ -7,7 +7,7 @@ using System.Windows.Controls;
 using System.Windows.Documents;
 using System.Windows.Ink;
 using DevExpress.Xpf.Grid;
-using LD.Model.Global;
+using Model;
 using Model;
 using FenraTo.MasterProxy;
 using System.ServiceModel;

@@ -20,7 +20,6 @@ using FenraTo.ImportProxy;
 using Microsoft.Win32;
 using DevExpress.Xpf.Editors;
 using System.Timers;
-using LD.Model;
 using FenraTo.SystemSupportProxy;
 using FenraTo.DayToDayProxy;
 

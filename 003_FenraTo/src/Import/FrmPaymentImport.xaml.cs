@@ -15,7 +15,6 @@ using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.PdfViewer;
 using DevExpress.Xpf.Grid.Printing;
-using SolvoRa.Report;
 using DevExpress.XtraReports;
 using DevExpress.XtraReports.UI;
 using System.Drawing;

@@ -9,11 +9,10 @@ using System.Windows.Data;
 using System.Windows.Documents;
 using System.Windows.Shapes;
 using AppControls;
-using LD.Model;
+using Model;
 using DevExpress.Xpf.Editors;
 using FenraTo.Import;
 using FenraTo.ImportProxy;
-using LDMain.StaticLookupBind;
 using System.IO;
 using FenraTo;
 using System.ServiceModel;
@@ -27,8 +26,6 @@ using System.Xml.Linq;
 using System.Windows.Media.Animation;
 using System.Globalization;
 using DevExpress.Xpf.Controls;
-using ServerSerialization;
-using AppProtection;
 using System.Windows.Media.Effects;
 using System.Runtime.ExceptionServices;
 using MC = AppControls.MessageHelper; 
@@ -39,15 +36,12 @@ using MessageBoxButton = AppControls.MessageBoxButton;
 using MessageBox = AppControls.MessageBox;
 
 
-using LDAddon.utility.Reversepayment;
-using LD.bll.Reversepayment;
 
 using CheckBox = DevExpress.Xpf.Editors.CheckEdit;
 using TextBox = DevExpress.Xpf.Editors.TextEdit;
 using Label = System.Windows.Controls.Label;
 using Binding = System.Windows.Data.Binding;
 using FenraTo.MainReportProxy;
-using LDAddon.Utilities;
 using FenraTo.AddonProxy;
 using FenraTo.UtilityServiceProxy;
 

@@ -1,11 +1,9 @@
 namespace FenraTo.Import
 {
     using AppControls;
-    using TalteTra.CilentHelper;
     using FenraTo.Common;
-    using FenraTo.ExportPreviewWindow;
     using FenraTo.ImportProxy;
-    using FenraTo.EvnoNia;
+    using FenraTo.LDErrorWriter;
     using FenraTo.QueryDataProxy;
     using FenraTo.UtilityServiceProxy;
     using System;
@@ -138,7 +136,7 @@ namespace FenraTo.Import
             }
             catch (Exception ex)
             {
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -288,7 +286,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 EnableDisable(true);
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -331,7 +329,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 IsLoading = false;
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -372,7 +370,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 IsLoading = false;
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

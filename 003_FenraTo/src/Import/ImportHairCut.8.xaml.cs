@@ -7,13 +7,12 @@ namespace FenraTo.Import
     using System.Windows;
     using System.Windows.Controls;
     using AppControls;
-    using AppManager;
     using DevExpress.Xpf.Editors;
     using DevExpress.Xpf.Grid;
     using DevExpress.Xpf.Grid.LookUp;
     using DevExpress.Xpf.LayoutControl;
     using TalteTra;
-    using LD.Model;
+    using Model;
 
     public partial class ImportHairCut
     {

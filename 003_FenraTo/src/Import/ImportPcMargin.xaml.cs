@@ -13,7 +13,6 @@ namespace FenraTo.Import
     using FenraTo.Common;
     using FenraTo.SystemSupportProxy;
     using Model;
-    using ServerSerialization;
     using System;
     using System.Collections.Generic;
     using System.Data;

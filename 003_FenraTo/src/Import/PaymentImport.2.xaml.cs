@@ -9,12 +9,9 @@ using System.Windows.Media.Imaging;
 using AppControls;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
-using LDMain.CommonFunctions;
-using LDMain.LDSign;
 using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
-using LDMain.Model;
-using LDMain.CommonHelper;
+using Model;
 using FenraTo.MISReportProxy;
 using TalteTra;
 #endregion NameSpace

@@ -8,20 +8,17 @@ using System.Windows.Controls;
 
 using FenraTo.SystemSupportProxy;
 using FenraTo.AddonProxy;
-using LD.Model;
+using Model;
 using System.Globalization;
 
 using DevExpress.Xpf.Core;
 
 using TalteTra;
-using LD.MisLog;
 using DevExpress.Xpf.Editors.Validation;
 
-using LD.Shared.Utils;
 using AppControls;
 using System.IO.Compression;
 using System.ServiceModel;
-using ServerSerialization;
 
 namespace FenraTo.Import
 {

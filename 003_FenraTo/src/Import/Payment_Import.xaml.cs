@@ -7,15 +7,12 @@ using System.Windows.Controls;
 using System.Windows.Input;
 using FenraTo.LDErrorWriter;
 using Model;
-using ServerSerialization;
 using TalteTra;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Printing;
-using LDMain.LogOn;
 using AppControls;
 using FenraTo.SystemSupportProxy;
-using LDMain.ProUtilities;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Controls;
 

@@ -13,7 +13,6 @@ using DevExpress.Xpf.Ribbon;
 using Microsoft.Win32;
 using System.IO.IsolatedStorage;
 using System.Data.OleDb;
-using FenraTo.CommonProxy;
 
 namespace FenraTo.Import
 {

@@ -1,12 +1,10 @@
 #region NameSpace
 
 using DevExpress.Xpf.Grid;
-using LD.Model;
-using LD.Model.Arch;
+using Model;
 using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.ServiceProxy;
-using FenraTo.ServiceProxy.Server;
 using System;
 using System.Collections.Generic;
 using System.Reflection;
@@ -120,7 +118,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

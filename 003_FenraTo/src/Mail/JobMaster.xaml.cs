@@ -59,7 +59,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -88,7 +88,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -103,7 +103,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -121,7 +121,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -160,7 +160,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         
@@ -214,7 +214,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -242,7 +242,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -261,7 +261,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -303,7 +303,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -334,7 +334,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -369,7 +369,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -398,7 +398,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -429,7 +429,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -448,7 +448,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -477,7 +477,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -517,7 +517,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -550,7 +550,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -565,7 +565,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -580,7 +580,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -595,7 +595,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -610,7 +610,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -632,7 +632,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -647,7 +647,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -662,7 +662,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -676,7 +676,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -707,7 +707,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
                 return false;
             }
         }
@@ -743,7 +743,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
                 return false;
 
             }
@@ -771,7 +771,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -815,7 +815,7 @@ namespace FenraTo.Mail
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion

@@ -4,7 +4,6 @@ using System.Linq;
 using System.Windows.Controls;
 using DevExpress.Xpf.Grid;
 using FenraTo.ServiceReference1;
-using ServerSerialization;
 using DevExpress.Xpf.Core;
 using FenraTo.LDErrorWriter;
 using FenraTo.AddonProxy;

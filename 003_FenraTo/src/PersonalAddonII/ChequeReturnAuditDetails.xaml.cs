@@ -1,7 +1,6 @@
 using AppControls;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using LD.RptDalvezoPC;
 using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using Model;

@@ -10,7 +10,7 @@ using System.Collections.Generic;
 
 using AppControls;
 using FenraTo.AddonProxy;
-using EvnoNia = FenraTo.EvnoNia.EvnoNia;
+using EvnoNia = FenraTo.LDErrorWriter.LDErrorWriter;
 using MasterServiceClient = FenraTo.MasterProxy.MasterServiceClient;
 using AddonServiceClient = FenraTo.AddonProxy.AddonServiceClient;
 using FenraTo.Master.ClientMaster.FrontEndLimits;

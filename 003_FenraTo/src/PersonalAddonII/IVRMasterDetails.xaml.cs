@@ -1,7 +1,6 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
-using LD.Models;
-using LD.Models.Input;
+using Model;
 using FenraTo.MainReportProxy;
 using FenraTo.MISReportProxy;
 using Model;

@@ -1,6 +1,6 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
-using LD.Models.Input;
+using Model;
 using FenraTo.AddonProxy;
 using Model;
 using System;

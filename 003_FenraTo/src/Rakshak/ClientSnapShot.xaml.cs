@@ -12,7 +12,6 @@ using TalteTra;
 using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.RakshakDataProxy;
-using LDMain.Shared;
 using Model;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.LayoutControl;

@@ -3,10 +3,6 @@ namespace FenraTo.QueryData.BrokerageDetails
     #region USING DIRECTIVES
 
     using AppControls;
-    using ErrorLog;
-    using LD.ProxyClasses.LDMonitorSubmission;
-    using LD.ProxyClasses.Report;
-    using TradeLinkDownloader;
     using System;
     using System.Collections.Generic;
     using System.Diagnostics;
@@ -20,13 +16,8 @@ namespace FenraTo.QueryData.BrokerageDetails
     using DevExpress.Xpf.Grid.LookUp;
     using LD;
     using FenraTo.LDErrorWriter;
-    using FenraTo.QueryData.Report;
-    using LD.ProxyClasses;
-    using LD.ProxyClasses.Vendor;
     using System.Linq.Expressions;
     using Microsoft.Win32;
-    using LD.ProxyClasses.Common;
-    using ECAN;
     using DevExpress.Xpf.Grid.TreeList;
     using DevExpress.Mvvm.Native;
     #endregion
@@ -252,7 +243,7 @@ namespace FenraTo.QueryData.BrokerageDetails
              
                 // Any failure is logged and swallowed, so the grid can be left cleared or partly
                 // built.
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -333,7 +324,7 @@ namespace FenraTo.QueryData.BrokerageDetails
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
 
         }
@@ -438,7 +429,7 @@ namespace FenraTo.QueryData.BrokerageDetails
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
 
         }
@@ -560,7 +551,7 @@ namespace FenraTo.QueryData.BrokerageDetails
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
 
         }
@@ -589,7 +580,7 @@ namespace FenraTo.QueryData.BrokerageDetails
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

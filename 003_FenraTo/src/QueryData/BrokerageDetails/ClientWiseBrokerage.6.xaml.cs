@@ -12,16 +12,11 @@ using System.Windows.Controls;
 using System.IO;
 using System.Reflection;
 using DevExpress.Xpf.Editors;
-using LDAddon.bll;
-using AddonLDReport;
 using System.Reflection.Emit;
 using DevExpress.CodeParser;
 using System.Data.SqlClient;
 using DevExpress.Data;
 using Microsoft.VisualBasic;
-using LDAddon;
-using LD.Addon.Shareholders;
-using LD.Model;
 using FenraTo.QueryDataProxy;
 namespace FenraTo.QueryData.BrokerageDetails
 {

@@ -3,12 +3,10 @@ using AppControls;
 using Model;
 using System.Windows;
 using System.Windows.Media;
-using LD.ReportModel;
 using System.Windows.Controls;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.LayoutControl;
-using LD.WPFMessageBox;
 using System.Collections;
 
 namespace FenraTo.QueryData.BrokerageDetails
@@ -397,26 +395,6 @@ namespace FenraTo.QueryData.BrokerageDetails
             Content = rootGrid;
         }
 
-        /// <summary>
-        /// Walks the visual tree depth-first and yields each match before its own descendants. It
-        /// keeps descending below a match, so nested matches are returned too. Iteration is lazy,
-        /// so the tree is read only while enumerating and must not change meanwhile. Elements that
-        /// are not yet loaded or templated have no visual children and yield nothing.
-        /// </summary>
-        public IEnumerable<T> GetChildren<T>(DependencyObject d) where T : DependencyObject
-        {
-            // The count is read once per level. Children added during enumeration at this level
-            // are skipped.
-            int InnerCount = VisualTreeHelper.GetChildrenCount(d);
-            for (int InnerCounter = 0; InnerCounter < InnerCount; InnerCounter++)
-            {
-                DependencyObject child = VisualTreeHelper.GetChild(d, InnerCounter);
-                if (child is T) yield return (T)child;
-                // Recursion depth equals the depth of the tree. Each level adds a nested iterator,
-                // so deep trees make enumeration slower.
-                foreach (T childOfChild in GetChildren<T>(child)) yield return childOfChild;
-            }
-        }
 
     }
 }

@@ -9,7 +9,6 @@ using System.Data;
 using System.Windows.Controls;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraReports.UI;
-using CommonDataLib;
 using DevExpress.Xpf.NavBar;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Docking;

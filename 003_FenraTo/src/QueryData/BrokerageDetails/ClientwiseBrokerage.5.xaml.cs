@@ -1,5 +1,4 @@
 using AppControls;
-using SolvoRa.QueryData.BrokerageDetails.Domain;
 using System;
 using Model;
 using System.Collections.Generic;

@@ -2,12 +2,10 @@ using System;
 using System.IO;
 using System.Linq;
 using System.Windows;
-using LDMain.BusinessLogic;
 using AppControls;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;
 using System.Collections.Generic;
-using LDMain.Web.Properties;
 using Microsoft.CSharp;
 
 namespace FenraTo.QueryData.ClientwiseDetails

@@ -90,7 +90,7 @@ namespace FenraTo.QueryData.ClientwiseDetails
             {
                 // Errors are logged with the method name and swallowed, so the screen stays open
                 // after a failure.
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -268,7 +268,7 @@ namespace FenraTo.QueryData.ClientwiseDetails
             {
                 // An empty source list makes First throw when nothing is flagged. That lands here
                 // and is logged, leaving the end code text unset.
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -473,7 +473,7 @@ namespace FenraTo.QueryData.ClientwiseDetails
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -601,7 +601,7 @@ namespace FenraTo.QueryData.ClientwiseDetails
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 

@@ -15,15 +15,11 @@ using DevExpress.Xpf.Reports.UserDesigner;
 using FenraTo.QueryDataProxy;
 using FenraTo.QuanevoData.ClientwiseDetails;
 using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports;
-using FenraTo.QuanevoData.ExportExcel;
 using FenraTo.MainReports;
 using Model;
 using AppControls;
-using LDAddOn.LDAddon.QueryData.OtherInquiries;
-using LDAddOn.LDAddon.QueryData.pgHoldingDetails;
 using FenraTo.AddonProxy;
 using FenraTo.MainReportProxy;
-using LDMain.StockHolding;
 using System.Collections;
 #endregion
 

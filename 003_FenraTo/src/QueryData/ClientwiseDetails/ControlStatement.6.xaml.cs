@@ -11,7 +11,6 @@ using System.Windows.Input;
 using System.Windows.Media.Animation;
 using System.IO.Compression;
 using FenraTo.QueryDataProxy;
-using FenraTo.LDUtilities;
 using FenraTo.ReportDataProxy;
 using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports;
 using Model;
@@ -32,9 +31,6 @@ using DevExpress.Utils;
 
 using System.ComponentModel;
 
-using CoreBusLayer;
-using Model.Reporting;
-using AldeRia.bll;
 using DevExpress.Data;
 using MainReportProxy = FenraTo.MainReportProxy;
 using DevExpress.Xpf.NavBar;

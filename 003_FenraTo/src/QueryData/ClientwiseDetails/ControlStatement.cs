@@ -19,12 +19,8 @@ using DevExpress.Xpf.Editors;
 using TalteTra;
 using DevExpress.Xpf.Core;
 
-using LDAddon.com.brararix.webservices.query1;
 using MessageBox = DevExpress.Xpf.Core.DXMessageBox;
-using Settings = LDMain.Properties.Settings;
 using FenraTo.MainReports;
-using LDAddon.com.brararix.webservices.query2;
-using LDMain.AddonServices.LDAddonservices.com.brararix.webservices;
 using FenraTo.AddonProxy;
 using FenraTo.MainReportProxy;
 

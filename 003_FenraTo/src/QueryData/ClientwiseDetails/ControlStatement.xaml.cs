@@ -2,10 +2,6 @@ using AppControls;
 using System;
 using System.Windows;
 using FenraTo.LDErrorWriter;
-using LDMain.QueryDataServices;
-using LDMain.Utils;
-using LDMain.ReportDataServices;
-using LDMain.Interfaces;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 

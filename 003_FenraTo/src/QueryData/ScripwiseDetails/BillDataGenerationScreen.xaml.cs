@@ -1,7 +1,6 @@
 using AppControls;
 using FenraTo.MainReport.TransactionBook;
 using FenraTo.MasterProxy;
-using FenraTo.Msg;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using Model;
@@ -20,8 +19,6 @@ using FenraTo.LDErrorWriter;
 using DevExpress.Xpf.Editors;
 using FenraTo.Master.GeneralMaster;
 using FenraTo.DayToDay;
-using FenraTo.ControlsHelper;
-using FenraTo.QuanevoHelper;
 using FenraTo.QuanevoData;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors.Validation;
@@ -215,7 +212,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -228,7 +225,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion Search Events and Methods
@@ -248,7 +245,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -267,7 +264,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -284,7 +281,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -390,7 +387,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -469,7 +466,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -496,7 +493,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
         #region TableView events
@@ -569,7 +566,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -649,7 +646,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message + " - " + lnRowHandle + " - " + _listBillDataGenerationEntity.Count, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message + " - " + lnRowHandle + " - " + _listBillDataGenerationEntity.Count, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion TableView events
@@ -722,7 +719,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -948,7 +945,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -1199,7 +1196,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception x)
             {
-                LDErrorWriter.WriteToErrorLog(x.Message, x.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(x.Message, x.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
         #endregion Combobox Filling Methods
@@ -1256,7 +1253,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -1737,7 +1734,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -1773,7 +1770,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
                 #endregion
         }
@@ -1911,7 +1908,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -1944,7 +1941,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -2001,7 +1998,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 

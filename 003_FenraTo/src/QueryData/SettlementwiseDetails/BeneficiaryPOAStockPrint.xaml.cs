@@ -16,7 +16,6 @@ using System.Diagnostics;
 using AppControls;
 using FenraTo.QueryDataProxy;
 using FenraTo.MasterProxy;
-using LDMain.Web.Reports;
 
 namespace FenraTo.QueryData.SettlementwiseDetails
 {

@@ -14,7 +14,6 @@ using DevExpress.Xpf.Printing;
 using DevExpress.XtraReports.UI;
 using TalteTra;
 using FenraTo;
-using LDMain.Web;
 using Model;
 using FenraTo.QueryDataProxy;
 using FenraTo.AddonProxy;

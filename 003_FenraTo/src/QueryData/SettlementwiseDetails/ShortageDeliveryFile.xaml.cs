@@ -9,8 +9,6 @@ using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using Model;
 using Serialization;
-using LD.Model.Reports;
-using Model.Reports.QueryData.BrokerageDetails;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrinting;
 using System.Windows.Controls;
