@@ -40,33 +40,6 @@ namespace FenraTo.Import
 
         #endregion
 
-        #region Layout Elements
-
-        internal DevExpress.Xpf.LayoutControl.LayoutControl layOutMain;
-        internal DevExpress.Xpf.LayoutControl.LayoutGroup mainGroupBox;
-        internal DevExpress.Xpf.LayoutControl.LayoutGroup lyGrpTiles;
-        internal AppControls.MyCrocine ntxtTotalVouchers;
-        internal AppControls.MyCrocine ntxtCorrectVouchers;
-        internal AppControls.MyCrocine ntxtVouchersPer;
-        internal AppControls.MyCrocine ntxtVoucherDr;
-        internal AppControls.MyCrocine ntxtVoucherCr;
-        internal AppControls.ActionControl navCrud;
-        internal DevExpress.Xpf.LayoutControl.LayoutGroup laySign;
-        internal DevExpress.Xpf.Grid.GridControl grdSign;
-        internal DevExpress.Xpf.Grid.GridColumn gridColumn22;
-        internal DevExpress.Xpf.Grid.GridColumn gridColumn23;
-        internal DevExpress.Xpf.Grid.GridColumn gridColumn17;
-        internal DevExpress.Xpf.Grid.GridColumn gridColumn24;
-        internal DevExpress.Xpf.Core.DXTabControl TabPayImportHeader;
-        internal DevExpress.Xpf.Core.DXTabItem tbiPayImportI;
-        internal DevExpress.Xpf.Grid.GridControl grdPaymentImport;
-        internal AppControls.EvraNex grvwPaymentImport;
-        internal DevExpress.Xpf.Core.DXTabItem tbiPayImportII;
-        internal DevExpress.Xpf.Grid.GridControl grdErrorImport;
-        internal AppControls.EvraNex vwErrorImport;
-
-        #endregion
-
         #region Properties
 
         public byte[] byteInFile { get; set; }
