@@ -119,7 +119,7 @@ namespace FenraTo.AuditReport
                     {
                         for (int i = 0; i <= cboOperator.SelectedItems.Count - 1; i++)
                         {
-                            lcOpertorDesc = lcOpertorDesc + (((FenraTo.ServiceReference1.clsTblgridclass)(cboOperator.SelectedItems[i])).Str1).ToString().Trim() + ",";
+                            lcOpertorDesc = lcOpertorDesc + (((FenraTo.clsTblgridclass)(cboOperator.SelectedItems[i])).Str1).ToString().Trim() + ",";
                         }
                         if (lcOpertorDesc.Length > 0)
                         {
@@ -168,7 +168,7 @@ namespace FenraTo.AuditReport
                 ExpoData.lcToDate = ddpToDate.DisplayText;
                 ExpoData.lcWorkSheetName = "Audit Database Details";
                 ExpoData.lcHeading = "Audit Database Details";
-                int lcTotalCount = ((System.Collections.Generic.IList<FenraTo.ServiceReference1.clsTblgridclass>)(cboOperator.ItemsSource)).Count;
+                int lcTotalCount = ((System.Collections.Generic.IList<FenraTo.clsTblgridclass>)(cboOperator.ItemsSource)).Count;
                 if (lcTotalCount == cboOperator.SelectedItems.Count)
                     ExpoData.lcActName = "Opeartor :- All Operator";
                 else

@@ -10,7 +10,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Documents;
 using System.Windows.Media.Animation;
-using QuanevoData = FenraTo.QueryDataProxy;
 using FenraTo.MainReportProxy;
 
 
@@ -240,7 +239,7 @@ namespace FenraTo.CustomControl
         #endregion NavButtonCllick
 
         #region  Service events
-        void objService_getNotionalProfitLossCompleted(object sender, QuanevoData.getNotionalProfitLossCompletedEventArgs e)
+        void objService_getNotionalProfitLossCompleted(object sender, QueryDataProxy.getNotionalProfitLossCompletedEventArgs e)
         {
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<NotionalProfitLossDerEntity>>(e.Result, out _listNotionalProfitLossDerEntity))
@@ -262,7 +261,7 @@ namespace FenraTo.CustomControl
 
             }
         }
-        void objService_getTransactionsCompleted(object sender, QuanevoData.getTransactionsCompletedEventArgs e)
+        void objService_getTransactionsCompleted(object sender, QueryDataProxy.getTransactionsCompletedEventArgs e)
         {
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<TransactionEntity>>(e.Result, out _listTransactionEntity))
@@ -281,7 +280,7 @@ namespace FenraTo.CustomControl
 
             }
         }
-        void objService_getNetFinalDeliveryCompleted(object sender, QuanevoData.getNetFinalDeliveryCompletedEventArgs e)
+        void objService_getNetFinalDeliveryCompleted(object sender, QueryDataProxy.getNetFinalDeliveryCompletedEventArgs e)
         {
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<UltimateStatusDeliveryEntity>>(e.Result, out _listUltimateStatusEntity))
@@ -364,7 +363,7 @@ namespace FenraTo.CustomControl
         private void FillGrid()
         {
             _CurrActionControl = this.navCrud;
-            QuanevoData.QuanevoDataServiceClient objService = ServiceFactory.CreateQuanevoDataClient();
+            QueryDataProxy.QuanevoDataServiceClient objService = ServiceFactory.CreateQuanevoDataClient();
             int reportindex = 0;
 
             if (objNotionalProfitLossDerEntity != null)
@@ -390,7 +389,7 @@ namespace FenraTo.CustomControl
                     reportindex = 3;
 
 
-                objService.getTransactionsCompleted += new EventHandler<QuanevoData.getTransactionsCompletedEventArgs>(objService_getTransactionsCompleted);
+                objService.getTransactionsCompleted += new EventHandler<QueryDataProxy.getTransactionsCompletedEventArgs>(objService_getTransactionsCompleted);
                 if (lDematShares)
                 {
                     IsLoading = true;
@@ -413,7 +412,7 @@ namespace FenraTo.CustomControl
 
                 IsLoading = true;
                 bool onlyOpenPos = false;
-                objService.getNotionalProfitLossCompleted += new EventHandler<QuanevoData.getNotionalProfitLossCompletedEventArgs>(objService_getNotionalProfitLossCompleted);
+                objService.getNotionalProfitLossCompleted += new EventHandler<QueryDataProxy.getNotionalProfitLossCompletedEventArgs>(objService_getNotionalProfitLossCompleted);
                 objService.getNotionalProfitLossAsync(reportindex, ClientCode, string.Empty, string.Empty, string.Empty, string.Empty, string.Empty, objNotionalPrfLossFilterCriteria.CashString, objNotionalPrfLossFilterCriteria.FoString, true, onlyOpenPos, false);
 
             }
@@ -428,7 +427,7 @@ namespace FenraTo.CustomControl
 
 
                 IsLoading = true;
-                objService.getNetFinalDeliveryCompleted += new EventHandler<QuanevoData.getNetFinalDeliveryCompletedEventArgs>(objService_getNetFinalDeliveryCompleted);
+                objService.getNetFinalDeliveryCompleted += new EventHandler<QueryDataProxy.getNetFinalDeliveryCompletedEventArgs>(objService_getNetFinalDeliveryCompleted);
 
                 objService.getNetFinalDeliveryAsync(reportindex, objUltimatStatusFilterCriteria.FirmNumber, objUltimatStatusFilterCriteria.POADate, objUltimatStatusFilterCriteria.OpCriteria,
                     ClientCode, ScripCode, objUltimatStatusFilterCriteria.CurrentFirm, objUltimatStatusFilterCriteria.ProductCode, objUltimatStatusFilterCriteria.Onlymismatch
@@ -444,7 +443,7 @@ namespace FenraTo.CustomControl
                     reportindex = 3;
 
                 IsLoading = true;
-                objService.getTransactionsCompleted += new EventHandler<QuanevoData.getTransactionsCompletedEventArgs>(objService_getTransactionsCompleted);
+                objService.getTransactionsCompleted += new EventHandler<QueryDataProxy.getTransactionsCompletedEventArgs>(objService_getTransactionsCompleted);
                 objService.getTransactionsAsync(reportindex, ClientCode, ScripCode, string.Empty, string.Empty, string.Empty, string.Empty, objNotionalPrfLossFilterCriteria.CashString, objNotionalPrfLossFilterCriteria.FoString, 0, "", "", "", "");
             }
 

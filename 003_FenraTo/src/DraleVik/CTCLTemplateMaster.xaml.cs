@@ -1631,9 +1631,9 @@ namespace FenraTo.DraleVik
                     CurrentRecordNumber = myPager._CurrRec = 1;
                     btnRefresh.IsEnabled = false;
                     myPager.IsEnabled = true;
-                    crud.SetEnable(ButtonType.Add, true);
-                    crud.SetEnable(ButtonType.Edit, true);
-                    crud.SetEnable(ButtonType.Browse, true);
+                    crud.SetEnable(AppControls.ButtonType.Add, true);
+                    crud.SetEnable(AppControls.ButtonType.Edit, true);
+                    crud.SetEnable(AppControls.ButtonType.Browse, true);
                     grCtclTemplate.Columns["NSELECT"].Visible = false;
                     return true;
                 };

@@ -32,8 +32,6 @@ using MC = AppControls.MessageHelper;
 using DevExpress.Mvvm.UI.Interactivity;
 using Application = System.Windows.Application;
 using MessageBoxImage = AppControls.MessageBoxImage;
-using MessageBoxButton = AppControls.MessageBoxButton;
-using MessageBox = AppControls.MessageBox;
 
 
 
@@ -343,7 +341,7 @@ namespace FenraTo.Import
                 lyoutTop.Orientation = System.Windows.Controls.Orientation.Horizontal;
                 lyoutTop.Width = Double.NaN;
                 IsLoading = true;
-                loWebSrv.getFirmMasterCompleted += new EventHandler<getFirmMasterCompletedEventArgs>(loWebSrv_getFirmMasterCompleted);
+                loWebSrv.getFirmMasterCompleted += new EventHandler<FenraTo.ImportProxy.getFirmMasterCompletedEventArgs>(loWebSrv_getFirmMasterCompleted);
                 loWebSrv.getFirmMasterAsync();
             }
             else if (OptionName == "brps03gen1614" || OptionName == "brps03gen1616")

@@ -186,7 +186,7 @@ namespace FenraTo.Import
                     string lcGroupCode = loRow.GROUPCODE == "NN" ? "NA" : "NX";
 
                     objQuanevo = ServiceFactory.CreateQuanevoDataClient();
-                    objQuanevo.getSettlementDetailsCompleted += new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+                    objQuanevo.getSettlementDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
                     objQuanevo.getSettlementDetailsAsync(0, 5, loRow.EXCHCODE, lcGroupCode, loRow.VALLAN, dtxtTransactionDate.DateTime, "", "PopUpClose");
                 }
             }
@@ -403,9 +403,9 @@ namespace FenraTo.Import
             }
         }
 
-        private void mAddonProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        private void mAddonProxy_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            mAddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
+            mAddonProxy.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
             if (e.Error != null)
                 MessageHelper.Show(e.Error);
             else if ((e.Result != null) && (e.Result.Count > 0))

@@ -3,7 +3,6 @@ namespace FenraTo.Import
     using AppControls;
     using FenraTo.Common;
     using FenraTo.ImportProxy;
-    using FenraTo.LDErrorWriter;
     using FenraTo.QueryDataProxy;
     using FenraTo.UtilityServiceProxy;
     using System;
@@ -136,7 +135,7 @@ namespace FenraTo.Import
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -286,7 +285,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 EnableDisable(true);
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -329,7 +328,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -370,7 +369,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

@@ -264,7 +264,7 @@ namespace FenraTo.Import
         private string SetTabHeader(string lcHeader)
         {
             if (TabControl != null && TabControl.Items.Count > 0)
-                ((DXTabItem)TabControl.Items[0]).Header = lcHeader;
+                ((DevExpress.Xpf.Core.DXTabItem)TabControl.Items[0]).Header = lcHeader;
             return lcHeader;
         }
         #endregion Private Methods

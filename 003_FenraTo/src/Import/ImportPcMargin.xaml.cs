@@ -589,12 +589,12 @@ namespace FenraTo.Import
 
         private void loSrvAddon_DownloadFileCompleted(object sender, DownloadFileCompletedEventArgs e)
         {
-            ConfirmationWindow window;
+            FenraTo.ConfirmationWindow window;
             this.loSrvAddon.DownloadFileCompleted -= new EventHandler<DownloadFileCompletedEventArgs>(this.loSrvAddon_DownloadFileCompleted);
             base.IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error))
             {
-                window = new ConfirmationWindow("Would you Wish To Download the Csv file ?", "Confirmation Window");
+                window = new FenraTo.ConfirmationWindow("Would you Wish To Download the Csv file ?", "Confirmation Window");
                 window.WorkDone += delegate(bool paraFlag) {
                     if (paraFlag)
                     {

@@ -984,7 +984,7 @@ namespace FenraTo.Import
                 EnableDisable(true);
             }
         }
-        void loWebSrv_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void loWebSrv_GetRolesDetailsCompleted(object sender, FenraTo.ImportProxy.GetRolesDetailsCompletedEventArgs e)
         {
             loWebSrv.GetRolesDetailsCompleted -= loWebSrv_GetRolesDetailsCompleted;
             if (e.Error != null)

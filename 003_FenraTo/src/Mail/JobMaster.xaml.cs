@@ -73,7 +73,7 @@ namespace FenraTo.Mail
                 {
                     if (e.Result != null)
                     {
-                        _LstMailClientParameter = FenraTo.Serialization.Server.Deserialize(e.Result) as List<Model.MailClientParameter>;
+                        _LstMailClientParameter = Serialization.Server.Deserialize(e.Result) as List<Model.MailClientParameter>;
                         if (_LstMailClientParameter != null)
                         {
                             grJobs.ItemsSource = _LstMailClientParameter.Where(x => x.jobType.ToString() == cboJobType.Text.Trim()).ToList();
@@ -114,7 +114,7 @@ namespace FenraTo.Mail
             {
                 if (e.Error == null)
                 {
-                    List<Model.FirmDetails> FirmDetailslist = (List<Model.FirmDetails>)(FenraTo.Serialization.Server.Deserialize(e.Result));
+                    List<Model.FirmDetails> FirmDetailslist = (List<Model.FirmDetails>)(Serialization.Server.Deserialize(e.Result));
                     cboFirmName.ItemsSource = FirmDetailslist;
                     cboFirmName.EditValue = CurrentCompany.Firmnumber;
                 }
@@ -274,7 +274,7 @@ namespace FenraTo.Mail
                 if (e.Error == null)
                 {
                     List<Model.MailClientParameter> _LstMailClientParameter = new List<Model.MailClientParameter>();
-                    _LstMailClientParameter = (List<Model.MailClientParameter>)(FenraTo.Serialization.Server.Deserialize(e.Result));
+                    _LstMailClientParameter = (List<Model.MailClientParameter>)(Serialization.Server.Deserialize(e.Result));
                     if (_LstMailClientParameter != null)
                     {
                         if (_LstMailClientParameter.Count > 0)

@@ -196,7 +196,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                     IsLoading = true;
                     grConClientBrokData.ItemsSource = null;
                     loWebSrv = ServiceFactory.CreateQuanevoDataClient();
-                    loWebSrv.getBrokerageCompleted += new EventHandler<getBrokerageCompletedEventArgs>(loWebSrv_getBrokerageCompleted);
+                    loWebSrv.getBrokerageCompleted += new EventHandler<FenraTo.QueryDataProxy.getBrokerageCompletedEventArgs>(loWebSrv_getBrokerageCompleted);
                     loWebSrv.getBrokerageAsync(tnEntireExchange, lcExchangeFilter, tnEntirebooktype, lcBooktypeFilter, tnStartsettlement, tnEndSettlement,
                           ldFromDt, ldToDt, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, CurrentCompany.BackEnd, tcDbfalias, lcUdsSelection, tcSubString,
                           cbcTransactionType.Text, lnEntireZone, lcZoneFilter, lnEntireRegion, lcRegionFilter, lnEntireBranch, lcBranchFilter, lcFirmFilter,
@@ -499,7 +499,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                     {
                         IsLoading = true;
                         grConClientBrokData.ItemsSource = null;
-                        loWebSrv.getBrokerageCompleted += new EventHandler<getBrokerageCompletedEventArgs>(loWebSrv_getBrokerageCompleted);
+                        loWebSrv.getBrokerageCompleted += new EventHandler<FenraTo.QueryDataProxy.getBrokerageCompletedEventArgs>(loWebSrv_getBrokerageCompleted);
                         loWebSrv.getBrokerageAsync(tnEntireExchange, lcExchangeFilter, tnEntirebooktype, lcBooktypeFilter, tnStartsettlement, tnEndSettlement,
                             ldFromDt, ldToDt, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, CurrentCompany.BackEnd, tcDbfalias, lcUdsSelection, tcSubString,
                             cbcTransactionType.Text, lnEntireZone, lcZoneFilter, lnEntireRegion, lcRegionFilter, lnEntireBranch, lcBranchFilter, lcFirmFilter,

@@ -29,7 +29,7 @@ namespace FenraTo.QueryData.ClientwiseDetails
         /// so the progress bar and print-option window are cleared even when the service call
         /// failed.
         /// </summary>
-        private void mdosPrint_GetDosClientControlCompleted(object sender, GetDosClientControlCompletedEventArgs e)
+        private void mdosPrint_GetDosClientControlCompleted(object sender, FenraTo.ReportDataProxy.GetDosClientControlCompletedEventArgs e)
         {
             try
             {

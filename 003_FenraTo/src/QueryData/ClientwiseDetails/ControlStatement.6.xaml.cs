@@ -275,10 +275,10 @@ namespace FenraTo.QueryData.ClientwiseDetails
             if (mDos != null)
             {
                 mDos.Abort();
-                mDos.GetDosClientControlCompleted -= new EventHandler<GetDosClientControlCompletedEventArgs>(mDos_GetDosClientControlCompleted);
+                mDos.GetDosClientControlCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetDosClientControlCompletedEventArgs>(mDos_GetDosClientControlCompleted);
                 // Both completion handlers are removed because mDos may have been wired for either
                 // the screen load or the print path.
-                mDos.GetDosClientControlCompleted -= new EventHandler<GetDosClientControlCompletedEventArgs>(mdosPrint_GetDosClientControlCompleted);
+                mDos.GetDosClientControlCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetDosClientControlCompletedEventArgs>(mdosPrint_GetDosClientControlCompleted);
                 mDos = null;
             }
 

@@ -190,7 +190,7 @@ namespace FenraTo.QueryData.ClientwiseDetails
                     // is "01,02" once the trailing comma is cut off.
                     for (int ii = 0; ii <= FilterFirmNo.Count - 1; ii++)
                     {
-                        FenraTo.Model.GetFirmMaster Obj = (FenraTo.Model.GetFirmMaster)(FilterFirmNo[ii]);
+                        Model.GetFirmMaster Obj = (Model.GetFirmMaster)(FilterFirmNo[ii]);
                         strFilterFirmno = strFilterFirmno + Obj.CUSERFIRMCODE.ToString().Trim() + ",";
                     }
                     if (strFilterFirmno.Length > 0)
@@ -214,7 +214,7 @@ namespace FenraTo.QueryData.ClientwiseDetails
                     var FilterZone = this.cbcZone.SelectedItems;
                     for (int i = 0; i <= FilterZone.Count - 1; i++)
                     {
-                        FenraTo.Model.GetZonalMaster Obj = (FenraTo.Model.GetZonalMaster)(FilterZone[i]);
+                        Model.GetZonalMaster Obj = (Model.GetZonalMaster)(FilterZone[i]);
                         FilterZonal = FilterZonal + Obj.CZOCODE.ToString().Trim() + ",";
                     }
                     // An empty zone selection is rejected earlier, so this string has at least one

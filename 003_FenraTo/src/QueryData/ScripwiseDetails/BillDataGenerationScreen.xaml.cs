@@ -82,8 +82,8 @@ namespace FenraTo.QueryData.ScripwiseDetails {
 
             this.cboSeries.SelectedIndexChangedHandler += new LookupEditSeriesMaster.SeriesLookupEditRowSelected(cboSeries_SelectedIndexChangedHandler);
 
-            this.cboSubscriptionNarrCode.SelectedIndexChangedHandler += new UserControls.LookupEditNarrationMaster.NarrLookupEditRowSelected(cboSubscriptionNarrCode_SelectedIndexChangedHandler);
-            this.cboNarration.SelectedIndexChangedHandler += new UserControls.LookupEditNarrationMaster.NarrLookupEditRowSelected(cboNarration_SelectedIndexChangedHandler);
+            this.cboSubscriptionNarrCode.SelectedIndexChangedHandler += new AppControls.UserControls.LookupEditNarrationMaster.NarrLookupEditRowSelected(cboSubscriptionNarrCode_SelectedIndexChangedHandler);
+            this.cboNarration.SelectedIndexChangedHandler += new AppControls.UserControls.LookupEditNarrationMaster.NarrLookupEditRowSelected(cboNarration_SelectedIndexChangedHandler);
             ButtonFunc();
             ButCrud.EnableButton(ButtonType.Close, false);
             frmSearch = new LDSearchWindow();

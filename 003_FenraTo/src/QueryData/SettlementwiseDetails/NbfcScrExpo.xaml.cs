@@ -557,7 +557,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     if (UserState == "Screen")
                     {
                         IsLoading = true;
-                        loWebSrv.getNbfcExpoCompleted += new EventHandler<getNbfcExpoCompletedEventArgs>(loWebSrv_getNbfcExpoCompleted);
+                        loWebSrv.getNbfcExpoCompleted += new EventHandler<FenraTo.QueryDataProxy.getNbfcExpoCompletedEventArgs>(loWebSrv_getNbfcExpoCompleted);
                         loWebSrv.getNbfcExpoAsync(lnSegment, asondate, asondate2, searchdate, lnEntireZone, lcZoneFilter, lnEntireRegion, lcRegionFilter, lnEntireBranch, lcBranchFilter, "", lcUdsSelection, UserState);
                     }
                     else if (UserState == "Preview")
@@ -1182,7 +1182,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 DateTime searchdate = DateTime.ParseExact(Helper.year4Dig(ddpMkt.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                 prgrBar.Visibility = Visibility.Visible;
                 QuanevoDataServiceClient loWebSrv = ServiceFactory.CreateQuanevoDataClient();
-                loWebSrv.getNbfcExpoCompleted += new EventHandler<getNbfcExpoCompletedEventArgs>(loWebSrv_getNbfcExpoCompleted);
+                loWebSrv.getNbfcExpoCompleted += new EventHandler<FenraTo.QueryDataProxy.getNbfcExpoCompletedEventArgs>(loWebSrv_getNbfcExpoCompleted);
                 loWebSrv.getNbfcExpoAsync(lnSegment, asondate, asondate2, searchdate, lnEntireZone, lcZoneFilter, lnEntireRegion, lcRegionFilter, lnEntireBranch, lcBranchFilter, "", "", "Preview");
             }
             catch (Exception ex)
@@ -1631,7 +1631,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
             }
         }
 
-        void loWebSrv_getNbfcExpoCompleted(object sender, getNbfcExpoCompletedEventArgs e)
+        void loWebSrv_getNbfcExpoCompleted(object sender, FenraTo.QueryDataProxy.getNbfcExpoCompletedEventArgs e)
         {
             try
             {
@@ -1748,7 +1748,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
             {
                 loWebSrv.Abort();
                 loWebSrv.getDosNbfcFileCompleted -= new EventHandler<getDosNbfcFileCompletedEventArgs>(loWebSrv_getDosNbfcFileCompleted);
-                loWebSrv.getNbfcExpoCompleted -= new EventHandler<getNbfcExpoCompletedEventArgs>(loWebSrv_getNbfcExpoCompleted);
+                loWebSrv.getNbfcExpoCompleted -= new EventHandler<FenraTo.QueryDataProxy.getNbfcExpoCompletedEventArgs>(loWebSrv_getNbfcExpoCompleted);
                 loWebSrv.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(loWebSrv1_getClientlistableCompleted);
                 loWebSrv.getNbfcDetailsCompleted -= new EventHandler<getNbfcDetailsCompletedEventArgs>(loWebSrv1_getNbfcDetailsCompleted);
                 loWebSrv = null;

@@ -323,7 +323,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 {
                     biPrintPropertiesView.IsBusy = true;
                     objReport = ServiceFactory.CreateMyReportsClient();
-                    objReport.GetShortageReportNameCompleted += new EventHandler<GetShortageReportNameCompletedEventArgs>(objReport_GetShortageReportNameCompleted);
+                    objReport.GetShortageReportNameCompleted += new EventHandler<FenraTo.ReportDataProxy.GetShortageReportNameCompletedEventArgs>(objReport_GetShortageReportNameCompleted);
                     objReport.GetShortageReportNameAsync(_objShortageDeliveryEntity, null);
                 }
             }
@@ -349,7 +349,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 {
                     biPrintPropertiesView.IsBusy = true;
                     objReport = ServiceFactory.CreateMyReportsClient();
-                    objReport.GetBrokTallyReportNameCompleted += new EventHandler<GetBrokTallyReportNameCompletedEventArgs>(objReport_GetBrokTallyReportNameCompleted);
+                    objReport.GetBrokTallyReportNameCompleted += new EventHandler<FenraTo.ReportDataProxy.GetBrokTallyReportNameCompletedEventArgs>(objReport_GetBrokTallyReportNameCompleted);
                     objReport.GetBrokTallyReportNameAsync(_objBrokTallyCriteria, null);
                 }
             }
@@ -462,10 +462,10 @@ namespace FenraTo.QueryData.SettlementwiseDetails
         /// The dialog closes first; the rest of this handler still runs on the closed window and
         /// only uses fields and the event result.
         /// </summary>
-        void objReport_GetShortageReportNameCompleted(object sender, GetShortageReportNameCompletedEventArgs e)
+        void objReport_GetShortageReportNameCompleted(object sender, FenraTo.ReportDataProxy.GetShortageReportNameCompletedEventArgs e)
         {
             this.Close();
-            objReport.GetShortageReportNameCompleted -= new EventHandler<GetShortageReportNameCompletedEventArgs>(objReport_GetShortageReportNameCompleted);
+            objReport.GetShortageReportNameCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetShortageReportNameCompletedEventArgs>(objReport_GetShortageReportNameCompleted);
             biPrintPropertiesView.IsBusy = false;
             navCrud.EnableButton(ButtonType.Print, true);
 
@@ -506,10 +506,10 @@ namespace FenraTo.QueryData.SettlementwiseDetails
             }
         }
 
-        void objReport_GetBrokTallyReportNameCompleted(object sender, GetBrokTallyReportNameCompletedEventArgs e)
+        void objReport_GetBrokTallyReportNameCompleted(object sender, FenraTo.ReportDataProxy.GetBrokTallyReportNameCompletedEventArgs e)
         {
             this.Close();
-            objReport.GetBrokTallyReportNameCompleted -= new EventHandler<GetBrokTallyReportNameCompletedEventArgs>(objReport_GetBrokTallyReportNameCompleted);
+            objReport.GetBrokTallyReportNameCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetBrokTallyReportNameCompletedEventArgs>(objReport_GetBrokTallyReportNameCompleted);
             biPrintPropertiesView.IsBusy = false;
             navCrud.EnableButton(ButtonType.Print, true);
 
@@ -637,8 +637,8 @@ namespace FenraTo.QueryData.SettlementwiseDetails
             if (objReport != null)
             {
                 objReport.Abort();
-                objReport.GetShortageReportNameCompleted -= new EventHandler<GetShortageReportNameCompletedEventArgs>(objReport_GetShortageReportNameCompleted);
-                objReport.GetBrokTallyReportNameCompleted -= new EventHandler<GetBrokTallyReportNameCompletedEventArgs>(objReport_GetBrokTallyReportNameCompleted);
+                objReport.GetShortageReportNameCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetShortageReportNameCompletedEventArgs>(objReport_GetShortageReportNameCompleted);
+                objReport.GetBrokTallyReportNameCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetBrokTallyReportNameCompletedEventArgs>(objReport_GetBrokTallyReportNameCompleted);
                 objReport.GetProbableShortageReportCompleted -= new EventHandler<GetProbableShortageReportCompletedEventArgs>(objReport_GetProbableShortageReportCompleted);
                 objReport.GetDosExchangeObligationCompleted -= new EventHandler<GetDosExchangeObligationCompletedEventArgs>(objReport_GetDosExchangeObligationCompleted);
             }

@@ -167,7 +167,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
 			}
 		}
 
-		private void _proxyday_GetFirmMasterCompleted(object sender, GetFirmMasterCompletedEventArgs e)
+		private void _proxyday_GetFirmMasterCompleted(object sender, FenraTo.DayToDayProxy.GetFirmMasterCompletedEventArgs e)
 		{
 			this._proxyday.GetFirmMasterCompleted -= this._proxyday_GetFirmMasterCompleted;
 			base.IsLoading = false;
@@ -316,7 +316,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
 			}
 		}
 
-		private void objQuanevo_getSettlementDetailsCompleted(object sender, getSettlementDetailsCompletedEventArgs e)
+		private void objQuanevo_getSettlementDetailsCompleted(object sender, FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs e)
 		{
 			this.objQuanevo.getSettlementDetailsCompleted -= this.objQuanevo_getSettlementDetailsCompleted;
 			try
@@ -364,7 +364,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
 			}
 		}
 
-		private void objQuanevo_getSettlementDetailsCompleted1(object sender, getSettlementDetailsCompletedEventArgs e)
+		private void objQuanevo_getSettlementDetailsCompleted1(object sender, FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs e)
 		{
 			this.objQuanevo.getSettlementDetailsCompleted -= this.objQuanevo_getSettlementDetailsCompleted1;
 			base.IsLoading = false;
