@@ -66,13 +66,13 @@ namespace FenraTo.DraleVik
             List<Model.ListContainer> oresults = new List<Model.ListContainer>();
             // Slot order is fixed by the service: 0 series, 1 exchanges, 2 default banks, 3
             // narrations; reordering it breaks every index below.
-            if (Helpers.DeCompressor.ErrorHandle(e.Error) && e.Result != null && Helpers.DeCompressor.Execute<List<Model.ListContainer>>(e.Result, out oresults))
+            if (DeCompressor.ErrorHandle(e.Error) && e.Result != null && DeCompressor.Execute<List<Model.ListContainer>>(e.Result, out oresults))
             {
-                List<Model.getSeriesmaster> objSeries = Helpers.DeCompressor.Execute<List<Model.getSeriesmaster>>(oresults[0].ListItem);
-                cboExchange.ItemsSource = Helpers.DeCompressor.Execute<System.Collections.Generic.List<Model.getExchangemaster>>(oresults[1].ListItem);
-                leBank.ItemsSource = Helpers.DeCompressor.Execute<System.Collections.Generic.List<Model.DefaultBankDetails>>(oresults[2].ListItem);
+                List<Model.getSeriesmaster> objSeries = DeCompressor.Execute<List<Model.getSeriesmaster>>(oresults[0].ListItem);
+                cboExchange.ItemsSource = DeCompressor.Execute<System.Collections.Generic.List<Model.getExchangemaster>>(oresults[1].ListItem);
+                leBank.ItemsSource = DeCompressor.Execute<System.Collections.Generic.List<Model.DefaultBankDetails>>(oresults[2].ListItem);
                 leBank.SelectedIndex = 0;
-                _NarrationMaster = Helpers.DeCompressor.Execute<List<Model.getNarrationmaster>>(oresults[3].ListItem);
+                _NarrationMaster = DeCompressor.Execute<List<Model.getNarrationmaster>>(oresults[3].ListItem);
 
                 System.Collections.Generic.List<Model.DefaultBankDetails> objDBInfo = new List<Model.DefaultBankDetails>();
                 // Both rows start on the first series code, so an empty series list throws here.

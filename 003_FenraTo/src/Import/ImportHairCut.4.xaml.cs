@@ -548,10 +548,10 @@ namespace FenraTo.Import
         {
             try
             {
-                // Only forwarded when something has subscribed to nfq.
-                if (nfq != null)
+                // Only forwarded when something has subscribed to UploadedSuccessfully.
+                if (UploadedSuccessfully != null)
                 {
-                    nfq(sender, e);
+                    UploadedSuccessfully(sender, e);
                 }
             }
             catch (Exception Ex)

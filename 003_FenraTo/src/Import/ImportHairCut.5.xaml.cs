@@ -42,7 +42,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -66,7 +66,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -88,7 +88,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -110,7 +110,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -136,7 +136,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -159,7 +159,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -343,7 +343,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 mSearchBox.GridControl.ShowLoadingPanel = false;
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -363,7 +363,7 @@ namespace FenraTo.Import
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -515,7 +515,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace,System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace,System.Reflection.MethodBase.GetCurrentMethod().Name);
                 cTxtDivDrAcc.IsEnabled = true;
             }
             
@@ -590,7 +590,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 EnableDisable(true);
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -609,7 +609,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 EnableDisable(true);
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 

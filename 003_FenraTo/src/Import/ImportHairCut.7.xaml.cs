@@ -538,7 +538,7 @@ namespace FenraTo.Import
             UploadVar = null;
             UploadVar2 = null;
             app = null;
-            nfq = null;
+            UploadedSuccessfully = null;
             objAutoTrade = null;
             #endregion Declarations
 

@@ -26,7 +26,7 @@ namespace FenraTo.Import
         /// The search box is created with each screen instance, but the uploader stays null until
         /// assigned, so any use before then must check it.
         /// </summary>
-        SearchBox objConfolder = new SearchBox(); Uploader objUploader;
+        SearchBox objConfolder = new SearchBox(); Uploader objUploader; SearchBox generateCol;
         /// <summary>
         /// This stays null until a filtered list is assigned.
         /// </summary>

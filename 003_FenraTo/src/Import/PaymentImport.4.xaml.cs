@@ -105,11 +105,11 @@ namespace FenraTo.Import
 
                     ExportGrid.ItemsSource = ExportData;
 
-                    string Result = ExportToExcel.ExportDataGrid(ExportGrid, fileName, title, watermark, string.Empty, string.Empty, string.Empty, AppResources.XLVersion);
+                    string Result = TalteTra.ExportToExcel.ExportDataGrid(ExportGrid, fileName, title, watermark, string.Empty, string.Empty, string.Empty, AppResources.XLVersion);
 
                 }
                 else
-                    ExportToExcel.ExportDataGrid(grdPaymentImport, fileName, title, watermark, string.Empty, string.Empty, string.Empty, AppResources.XLVersion);
+                    TalteTra.ExportToExcel.ExportDataGrid(grdPaymentImport, fileName, title, watermark, string.Empty, string.Empty, string.Empty, AppResources.XLVersion);
             }
         }
     }

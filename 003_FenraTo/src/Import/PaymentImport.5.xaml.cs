@@ -515,16 +515,16 @@ namespace FenraTo.Import
                                 {
                                     ErrorWindow.Result loRes;
                                     loRes = MessageHelper.Show(OptionName + " Voucher Entry Updated", "Save Data");
-                                    // nhr is raised only after the first button is pressed, and
+                                    // importSaved is raised only after the first button is pressed, and
                                     // only when sebiflag or IntraDayflag is set. isPaymentSave is
                                     // set whatever the answer.
                                     if (loRes == ErrorWindow.Result.Btn1)
                                     {
-                                        if (nhr != null)
+                                        if (importSaved != null)
                                         {
                                             if (nError == 0)
                                                 if (sebiflag || IntraDayflag)
-                                                    nhr(this, new EventArgs());
+                                                    importSaved(this, new EventArgs());
                                         }
                                     }
                                     isPaymentSave = true;

@@ -29,7 +29,7 @@ namespace FenraTo.PersonalAddonII
         private AddonServiceClient mClient = null;
         private List<string> RolesDet = new List<string>();
         private List<modNationality> State = null;
-        private List<tblld> lstoptType = null;
+        private List<Model.tblld> lstoptType = null;
         private ModHirerchyMaster param = null;
         private SubHierarchyMast objReg = new SubHierarchyMast();
         private List<ModHirerchyMaster> lstHierarchy = null;
