@@ -36,7 +36,7 @@ namespace FenraTo.Import
     /// <summary>
     /// ImportHairCut :UserControl
     /// </summary>
-    public partial class ImportHairCut : BaseControl, IComponentConnector
+    public partial class ImportHairCut : BaseControl
     {
         ImportServiceClient loWebSrv = null;
         DayToDayServiceClient loData = null;

@@ -399,7 +399,7 @@ namespace FenraTo.Import
 
                                 // The list is serialized first and then compressed, and the
                                 // compressed bytes are what get uploaded.
-                                byte[] xmlSerialized = Client.Serialize(_RevPayvalid);
+                                byte[] xmlSerialized = Serialization.Client.Serialize(_RevPayvalid);
                                 byte[] compressedByteArray = DeCompressor.GetCompressedByteArray(xmlSerialized);
 
                                 objUploader = new Uploader(lcxmlReversalPayfile, compressedByteArray);
