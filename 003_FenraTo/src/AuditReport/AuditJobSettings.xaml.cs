@@ -35,7 +35,7 @@ namespace FenraTo.AuditReport
     /// <summary>
     /// Interaction logic for AuditJobSettings.xaml
     /// </summary>
-    public partial class AuditJobSettings : BaseControl
+    public partial class AuditJobSettings : BaseControl, IBaseControl
     {
 
         List<AuditUsUkjobdetails> _lstAuditUsUkjobdetails = null;
@@ -340,14 +340,14 @@ namespace FenraTo.AuditReport
 
         #endregion
 
-        public override string GetTitle()
+        public string GetTitle()
         {
             return "Job Setting Reports";
         }
 
         #region Public Methods
 
-        public override System.Windows.Controls.Control DefaultFocusableControl
+        public System.Windows.Controls.Control DefaultFocusableControl
         {
             get
             {
@@ -355,7 +355,7 @@ namespace FenraTo.AuditReport
             }
         }
 
-        public override void Dispose()
+        public void Dispose()
         {
             #region implementation
 

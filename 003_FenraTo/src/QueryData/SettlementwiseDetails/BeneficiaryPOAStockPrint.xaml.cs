@@ -993,12 +993,12 @@ namespace FenraTo.QueryData.SettlementwiseDetails
 
         #region Implementation of BaseControl
 
-        public override string GetTitle()
+        public string GetTitle()
         {
             return string.Empty;
         }
 
-        public override System.Windows.Controls.Control DefaultFocusableControl
+        public System.Windows.Controls.Control DefaultFocusableControl
         {
             get { return cboSendOutputto; }
         }
