@@ -75,6 +75,13 @@ Partial Public MustInherit Class ApexClass
 
         Private _initialized As Boolean
 
+        Public Enum Algorithm
+            Des
+            [RC2]
+            [Rijndael]
+            TripleDes
+        End Enum
+
         Private Sub New()
         End Sub
 
