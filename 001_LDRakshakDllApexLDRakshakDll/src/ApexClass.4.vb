@@ -249,6 +249,10 @@ Partial Public MustInherit Class ApexClass
 
         End Function
 
+        Public Function Decrypt(data As CryptoBuffer) As CryptoBuffer
+            Return Decrypt(New MemoryStream(data.Bytes))
+        End Function
+
         Public Function Decrypt(inputStream As Stream, keyValue As CryptoBuffer) As CryptoBuffer
             Me.Key = keyValue
 
