@@ -27,9 +27,9 @@ Public NotInheritable Class ClientExchangeBill
         Me.ConnectionString = GetConnectionString(DataString)
         Me.LocalDirectory = LocalOutPutDirectory
         Me.TransactionDate = TransactionDate
-        ' When TryImportRecords returns True, no query runs. The method hands back an empty table,
+        ' When TryImportRecords returns False, no query runs. The method hands back an empty table,
         ' and the message is whatever the import left in ErrorMessage.
-        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalDirectory, CalledFrom, BranchCode, ComputerName) Then
+        If Not TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalDirectory, CalledFrom, BranchCode, ComputerName) Then
             ClientExchBillErrorMessage = Me.ErrorMessage
             Return ClientBillGrid
         Else

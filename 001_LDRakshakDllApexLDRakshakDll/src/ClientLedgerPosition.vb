@@ -40,8 +40,8 @@ Public Class ClientLedgerPosition : Inherits ApexClass
             Me.TransactionDate = TransactionDate
             Me.LocalOutPutDirectory = LocalOutPutDirectory
 
-            ' A True result here means the import step failed.
-            If TryImportRecords(LoginId, Password, DataString, LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
+            ' A False result here means the import step failed.
+            If TryImportRecords(LoginId, Password, DataString, LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
 
                 ClientLedgerPositionErrorMessage = GetPapaMasterError(Me)
                 Return Nothing

@@ -40,9 +40,9 @@ Partial Public NotInheritable Class ClsBranchWiseSummary
             ' A Nothing report type throws here and is reported through the catch block.
             _configKey = ReportType.ToUpper
 
-            ' A True result means the import failed, so its last error is passed back and no table
+            ' A False result means the import failed, so its last error is passed back and no table
             ' is returned.
-            If TryImportRecords(ConnectionString, _password, DataString, _outputDirectory, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(ConnectionString, _password, DataString, _outputDirectory, CalledFrom, BranchCode, ComputerName) Then
                 BranchWiseSummaryError = _LastErrorMessage
                 Return Nothing
             End If

@@ -25,7 +25,7 @@ Public NotInheritable Class ClsCapitalMTMRisk
                 Me.CalledFrom = "Normal"
             End If
 
-            If TryImportRecords(Me.LoginId, Me.Password, DataString, LocalOutPutDir, Me.CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(Me.LoginId, Me.Password, DataString, LocalOutPutDir, Me.CalledFrom, BranchCode, ComputerName) = False Then
                 CapitalMTMRiskErrorMessage = "Risk : 684 - " & Me.CapitalMTMRiskErrorMessage
                 CapitalMTMRisk = Nothing
                 Exit Function

@@ -39,7 +39,7 @@ Public Class ClsCircuitLimit
       m_OutPutDirectoryPath = LocalOutPutDirectory
       m_TransactionDate = TransactionDate
 
-      If TryImportRecords(m_LoginId, m_Password, DataString, m_OutPutDirectoryPath, CalledFrom, BranchCode,
+      If Not TryImportRecords(m_LoginId, m_Password, DataString, m_OutPutDirectoryPath, CalledFrom, BranchCode,
                                 ComputerName
                                 ) Then
         CircuitLimitErrorMessage = ErrorCodes.InvalidUser

@@ -50,10 +50,10 @@ Public NotInheritable Class ClsFoUtiliAutoSquareOff
             Dim WatchDetail As String = String.Empty
             Dim lookin As New DataTable
             Dim finalvalue As Boolean
-            ' A True result here means the import failed. The base class message is copied out and
+            ' A False result here means the import failed. The base class message is copied out and
             ' Nothing is returned before any client is examined.
             finalvalue = TryImportRecords(userID, userPWD, DataString, LocalOutPutDirectoryLookIn, CalledFrom, BranchCode, ComputerName)
-            If finalvalue Then
+            If Not finalvalue Then
                 AutoSquareOffErrorMessage = GrossExposureErrorMessage
                 Return Nothing
             End If

@@ -19,9 +19,9 @@ Partial Public NotInheritable Class ClsMangementDashbord
             _lastRunTime = iDtFromDate
             ReportId = iIntCumulative
             TextField04 = iStrDateDKIC
-            ' When this returns True, the step ends with the validation message and no data,
+            ' When this returns False, the step ends with the validation message and no data,
             ' and no report threads are started.
-            If (TryImportRecords(UserName, CloseMarker, iStrCircleId, TextField04, iStrFeederId, iStrSubdivId, iStrCircle)) = True Then
+            If (TryImportRecords(UserName, CloseMarker, iStrCircleId, TextField04, iStrFeederId, iStrSubdivId, iStrCircle)) = False Then
                 TextField24 = Me.GetValidationMessage()
                 Return Nothing
             End If

@@ -38,9 +38,9 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
             ' In VB, comparing a String to Nothing with = also matches an empty string, so
             ' both Nothing and "" become "Dll".
             If _CalledFrom = Nothing Then _CalledFrom = "Dll"
-            ' True here means the import failed. The inherited SpanErrorMessage is passed on
+            ' False here means the import failed. The inherited SpanErrorMessage is passed on
             ' under the E010 prefix.
-            If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, _CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, _CalledFrom, BranchCode, ComputerName) = False Then
                 MinimumSpanErrorMessage = "E010," + SpanErrorMessage
                 Return Nothing
             End If

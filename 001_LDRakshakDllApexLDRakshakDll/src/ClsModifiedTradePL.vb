@@ -23,9 +23,9 @@ Public Class ClsModifiedTradePL
             Me.TransactionDate = TransactionDate
             Me.LocalOutPutDirectory = LocalOutPutDirectory
 
-            ' The raw DataString parameter goes to the pre-check, not the reversed field. A True
+            ' The raw DataString parameter goes to the pre-check, not the reversed field. A False
             ' result ends the call before any query is built or run.
-            If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 Me.ModifiedTradePLErrorMessage = LDRakshakErrorMessage(Me)
                 Return Nothing
             End If

@@ -39,7 +39,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
             Me._clientCode = Clientcode
             Me._outputDirectory = LocalOutPutDirectory
             Me.StatusText = ClientStatus
-            If TryImportRecords(Me.UserName, Me.Password, DataString, Me._outputDirectory, CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(Me.UserName, Me.Password, DataString, Me._outputDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 Me.RiskMonitoringErrorMessage = Me.ErrorMessage
                 Return Nothing
             End If

@@ -26,7 +26,7 @@ Partial Public Class ClsScripClientCircuitInformation
         Me._DataString = DataString.Split(ChrW(253))(1)
         _LocalOutPutDirectory = LocalOutPutDirectory
         _TransactionDate = TransactionDate
-        If TryImportRecords(Me.LoginId, Me.Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+        If Not TryImportRecords(Me.LoginId, Me.Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
             ScripClientCircuitInformationErrorMessage = SpanErrorMessage
             Return Nothing
         End If

@@ -43,8 +43,8 @@ Public NotInheritable Class IllequidScripTransactions
         _TrnxDate = TransactionDate
         _DetailReport = DetailReport
 
-        ' A True result ends the call with the default message and no table.
-        If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+        ' A False result ends the call with the default message and no table.
+        If Not TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
             IllequidScripTransactionsReportErrorMessage = ReportErrorMessageDefault
             Return Nothing
         End If

@@ -22,9 +22,9 @@ Public NotInheritable Class MarketRateWatch
             txtPublicKey = ModuleModifier.ConvertToUnsafeString(ModuleModifier.FromHex(ModuleObject.ComputeHash(DataString, 24)))
             strLocalOutputDirectory = LocalOutPutDirectory
             dtTransactionDate = TransactionDate
-            ' When TryImportRecords returns True, no query runs and DataTableHolder.Table is
+            ' When TryImportRecords returns False, no query runs and DataTableHolder.Table is
             ' returned.
-            If TryImportRecords(txtLoginId, txtPassword, DataString, strLocalOutputDirectory, CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(txtLoginId, txtPassword, DataString, strLocalOutputDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 MarketRateWatchErrorMessage = GetErrorKeyData(Me)
                 Return DataTableHolder.Table
             End If
@@ -119,9 +119,9 @@ Public NotInheritable Class NewClientReport
             txtPublicKey = ModuleModifier.ConvertToUnsafeString(ModuleModifier.FromHex(ModuleObject.ComputeHash(DataString, 24)))
             strLocalOutputDirectory = LocalOutPutDirectory
             dtTransactionDate = TransactionDate
-            ' When TryImportRecords returns True, no query runs and DataTableHolder.Table is
+            ' When TryImportRecords returns False, no query runs and DataTableHolder.Table is
             ' returned.
-            If TryImportRecords(txtLoginId, txtPassword, DataString, strLocalOutputDirectory, CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(txtLoginId, txtPassword, DataString, strLocalOutputDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 NewClientReportErrorMessage = GetErrorKeyData(Me)
                 Return DataTableHolder.Table
             End If

@@ -34,9 +34,9 @@ Public NotInheritable Class MarginCalculator
             ' True only for the exact, case-sensitive value "FromFolder".
             CalledFromFolder03 = CalledFrom = "FromFolder"
 
-            ' TryImportRecords returning True is treated as failure: the error text is copied and
+            ' TryImportRecords returning False is treated as failure: the error text is copied and
             ' Nothing is returned before any calculation starts.
-            If TryImportRecords(LoginId03, Password03, DataString, LocalOutPutDirectory03, CalledFrom03, BranchCode, ComputerName) = True Then
+            If TryImportRecords(LoginId03, Password03, DataString, LocalOutPutDirectory03, CalledFrom03, BranchCode, ComputerName) = False Then
                 MarginCalculatorErrorMessage = SpanErrorMessage()
                 Return Nothing
             Else

@@ -34,9 +34,9 @@ Public NotInheritable Class RKTerminalSummary
         Me.TransDate = TransactionDate
 
         Try
-            ' When TryImportRecords returns True, no query runs. The LoadData result becomes the
+            ' When TryImportRecords returns False, no query runs. The LoadData result becomes the
             ' message and Nothing is returned.
-            If TryImportRecords(UserLoginID, UserPassword, DataString, OutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(UserLoginID, UserPassword, DataString, OutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 RKTerminalSummaryErrorMessage = LoadData()
                 Return Nothing
             End If

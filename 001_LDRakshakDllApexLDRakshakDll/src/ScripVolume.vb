@@ -40,7 +40,7 @@ Public NotInheritable Class ScripVolume
         _ExchangeCode = ExchangeCode
         ' When TryImportRecords succeeds, no request is built. The result comes from
         ' DataTableHolder.Table, and BranchCode is used only here.
-        If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+        If Not TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
             ScripVolumeErrorMessage = Me.ApexClassErrorMessage
             Return DataTableHolder.Table
         Else

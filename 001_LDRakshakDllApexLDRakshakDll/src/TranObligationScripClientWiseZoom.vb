@@ -34,7 +34,7 @@ Public NotInheritable Class TranObligationScripClientWiseZoom
             TranObligationScripClientWiseZoomStrikePrice = StrikePrice
             TranObligationScripClientWiseZoomExchangeCode = ExchangeCode
 
-            If TryImportRecords(TranObligationScripClientWiseZoomLoginId, TranObligationScripClientWiseZoomPassword, DataString, TranObligationScripClientWiseZoomLocalOutputDirectory, CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(TranObligationScripClientWiseZoomLoginId, TranObligationScripClientWiseZoomPassword, DataString, TranObligationScripClientWiseZoomLocalOutputDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 TranObligationScripClientWiseZoomErrorMessage = Parent.GetErrorMessage(Me)
                 Exit Function
             End If

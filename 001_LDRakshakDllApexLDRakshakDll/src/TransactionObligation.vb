@@ -43,7 +43,7 @@ Public NotInheritable Class TransactionObligation
             privateTurnOverOnStrikePrice = TurnOverOnStrikePrice
             ' On failure the connection error text becomes the status and SqlTableNull is
             ' returned before any SQL is built.
-            If TryImportRecords(privateLogin, privatePassword, DataString, privateLocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(privateLogin, privatePassword, DataString, privateLocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
 
             Else
                 TranObligationErrorMessage = ReportingDbConnection.ConnectionErrorMsg

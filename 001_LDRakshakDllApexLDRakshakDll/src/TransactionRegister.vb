@@ -22,7 +22,7 @@ Public NotInheritable Class TransactionRegister
             Me.DataString = DataString.Split(GetLanguageTypeCharArray(PipeConstant))(2)
             Me.LocalOutPutDirectory = LocalOutPutDirectory
             Me.TransactionDateTime = TransactionDate
-            If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
                 TransactionRegisterErrorMessage = ApexReportsForm(Me)
                 Return Nothing
             End If

@@ -33,7 +33,7 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         Me.EntireExchange = EntireExchange
         Me.Exchange = Exchange
         Me.LocalOutPutDirectory = LocalOutPutDirectory
-        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
+        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
             Me.BranchSpanMarginComparisonErrorMessage = Me.GetCustomMessage
             Return Nothing
         End If
@@ -178,7 +178,7 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         Dim ClientSpanArguments, PreviousSpanArguments As String
         Dim ReportThread, PremiumThread, PreviousSpanThread, ClientSpanThread As Thread
 
-        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
+        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
             Me.BranchSpanMarginComparisonErrorMessage = Me.GetCustomMessage
             Return Nothing
         End If

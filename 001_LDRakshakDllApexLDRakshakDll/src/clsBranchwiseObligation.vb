@@ -46,9 +46,9 @@ Public NotInheritable Class clsBranchwiseObligation
             _DataString = DataString.Split(Chr(128))
             _LocalOutPutDirectory = LocalOutPutDirectory
             _TransactionDate = TransactionDate
-            ' A True return means the import failed. The base class message is passed on and an
+            ' A False return means the import failed. The base class message is passed on and an
             ' empty table is returned. The Finally block still runs KillData.
-            If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
                 BranchwiseObligationErrorMessage = MyBase.ErrorMessage
                 Exit Function
             End If
@@ -877,7 +877,7 @@ Public NotInheritable Class clsBranchwiseObligation
             _DataString = DataString.Split(Chr(128))
             _LocalOutPutDirectory = LocalOutPutDirectory
             _TransactionDate = TransactionDate
-            If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
                 BranchwiseObligationZoomErrorMessage = MyBase.ErrorMessage
                 Exit Function
             End If

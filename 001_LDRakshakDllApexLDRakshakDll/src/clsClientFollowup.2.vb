@@ -26,8 +26,8 @@ Partial Public NotInheritable Class clsClientFollowup
         _decodedDataString = String.Join(",", DataString.Split(","c).[Select](Function(str) "'" & str & "'"))
 
         _outputDirectory = LocalOutPutDirectory
-        ' A True result returns the message table before any query runs.
-        If TryImportRecords(_loginId, _password, DataString, _outputDirectory, CalledFrom, BranchCode, ComputerName) Then
+        ' A False result returns the message table before any query runs.
+        If Not TryImportRecords(_loginId, _password, DataString, _outputDirectory, CalledFrom, BranchCode, ComputerName) Then
             Return ClientFollowupErrorMessage()
         End If
 

@@ -31,9 +31,9 @@ Public NotInheritable Class clsClientNetPosition
             mDataString = DataString.Split(Chr(209))(2)
             mTransactionDate = TransactionDate
             mLocalOutPutDirectory = LocalOutPutDirectory
-            ' A True result ends the call before any query runs, returning Nothing with
+            ' A False result ends the call before any query runs, returning Nothing with
             ' ClassErrorMessage as the error text.
-            If TryImportRecords(mLoginId, mPassword, DataString, mLocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(mLoginId, mPassword, DataString, mLocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
                 ClientNetPositionErrorMessage = ClassErrorMessage
                 Return Nothing
             End If

@@ -24,7 +24,7 @@ Public NotInheritable Class clsFOBannedScrip
             _LocalOutPutDirectory = LocalOutPutDirectory
             _TransactionDate = TransactionDate
             _CalledFrom = CalledFrom
-            If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, _CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, _CalledFrom, BranchCode, ComputerName) = False Then
 
                 FOBannedScripError = E_GetError
                 Return Nothing

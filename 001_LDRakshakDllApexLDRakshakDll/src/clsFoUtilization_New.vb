@@ -35,7 +35,7 @@ Public NotInheritable Class clsFoUtilization_New
             Me.LocalOutPutDirectory = LocalOutPutDirectory
             Me.OnlyTraded = OnlyTraded
             Me.ReportType = ReportType
-            If TryImportRecords(Me.mLoginID, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(Me.mLoginID, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 FoUtilizationErrorMessage = ErrorMessage
                 Return Nothing
             End If

@@ -38,7 +38,7 @@ Public NotInheritable Class clsMarketwatchStatistics
 
             Me.Exchange = Exchange
 
-            If TryImportRecords(Me.LoginId, Me.Password, DataString, LocalOutPutDirector, CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(Me.LoginId, Me.Password, DataString, LocalOutPutDirector, CalledFrom, BranchCode, ComputerName) = False Then
                 Me.MarketwatchStatisticsErrorMessage = Me.ErrorMessage
                 Return Nothing
 

@@ -19,7 +19,7 @@ Public NotInheritable Class clsPureDebit
             cpd = LocalOutPutDirectory
             Dim sql As String = String.Empty
 
-            If TryImportRecords(LID, Password, DataString, cpd, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(LID, Password, DataString, cpd, CalledFrom, BranchCode, ComputerName) Then
                 PureDebitErrorMessage = Me.GetStringProperty
                 Return DataTable_Empty
             End If

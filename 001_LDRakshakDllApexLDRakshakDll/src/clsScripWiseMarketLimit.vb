@@ -33,9 +33,9 @@ Public NotInheritable Class clsScripWiseMarketLimit
             Dim SqlStr As String = String.Empty
             Dim DsResult As New DataTable
             If CalledFrom <> "" Then
-                ' A True result aborts the query and reports the import's error. The raw
+                ' A False result aborts the query and reports the import's error. The raw
                 ' DataString goes to the import, and the decoded one goes to the query call.
-                If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+                If Not TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
                     ScripWiseMarketLimitErrorMessage = Me.ErrorMessage
                     Return Nothing
                 End If

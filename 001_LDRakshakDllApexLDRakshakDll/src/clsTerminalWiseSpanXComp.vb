@@ -27,7 +27,7 @@ Public NotInheritable Class clsTerminalWiseSpanXComp
 
             ' Gets the full, unsplit DataString parameter, not the single line stored above. True
             ' means validation failed.
-            Dim ValidationError As Boolean = TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName)
+            Dim ValidationError As Boolean = Not TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName)
 
             If ValidationError = True Then
                 CtcTerrminalWiseSpanCompErrorMessage = Me.ToString
