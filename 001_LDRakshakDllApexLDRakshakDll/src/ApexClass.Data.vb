@@ -1,0 +1,120 @@
+Imports System.Data.SqlClient
+
+Partial Public MustInherit Class ApexClass
+    Inherits RkDataConnect
+
+#Region "Data access the jobs share"
+
+    ' Every job hands its query and the caller's login, password and data string to one of the
+    ' functions below. They all run the query on SQL Server through SqlClient with the connection
+    ' string "Data Source={data string};User ID={login};Password={password}", fill a DataTable and
+    ' put "" (success) or the failure text in the caller's message variable. The names differ
+    ' from job to job; each is kept as its callers spell it.
+
+    Friend Shared Function SqlConnectionString(ByVal DataString As String, ByVal LoginId As String, ByVal Password As String) As String
+        Return String.Format("Data Source={0};User ID={1};Password={2}", DataString, LoginId, Password)
+    End Function
+
+    Friend Shared Function ExecuteDataTable(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Dim table As New DataTable
+        Try
+            Using adapter As New SqlDataAdapter(Query, SqlConnectionString(DataString, LoginId, Password))
+                adapter.Fill(table)
+            End Using
+            ErrorMessage = String.Empty
+        Catch ex As Exception
+            ErrorMessage = ex.Message
+        End Try
+        Return table
+    End Function
+
+    ''' <summary>Runs a statement with the login of the last TryImportRecords.</summary>
+    Friend Function ExecuteQuery(ByVal Query As String) As Integer
+        Using connection As New SqlConnection(SqlConnectionString(_dbServer, _dbUserName, _telnoFen))
+            connection.Open()
+            Using command As New SqlCommand(Query, connection)
+                Return command.ExecuteNonQuery()
+            End Using
+        End Using
+    End Function
+
+    Friend Shared Function GetDataAdapter(ByVal Query As String, ByVal ConnectionString As String) As SqlDataAdapter
+        Return New SqlDataAdapter(Query, ConnectionString)
+    End Function
+
+    Friend Shared Function ExecuteQuery(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function GetDataTable(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function ReturnDataTable(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function FillDatatable(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function ExecuteCIDashboardDataTable(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function ExeSqlDs(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function FetchData(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function GetQueryResult(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function fnGetData(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function getTableInfo(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function GetDataTableFromExchangeServer(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function GetLongShortOp(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function DeliverableQuery(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function OpenSelectedTable(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function FetchDataFromDB_GetDatatable(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function ExecuteTradeQueryReturnDataTable(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function GetRsFromAccessByString(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal LocalOutPutDirectory As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    ''' <summary>The message the last TryImportRecords or licence check left (ErrorMessage).</summary>
+    Friend Function GetLastError() As String
+        Return ErrorText
+    End Function
+
+#End Region
+
+End Class
