@@ -43,7 +43,7 @@ Public Class ClientLedgerPosition : Inherits ApexClass
             ' A False result here means the import step failed.
             If TryImportRecords(LoginId, Password, DataString, LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
 
-                ClientLedgerPositionErrorMessage = GetPapaMasterError(Me)
+                ClientLedgerPositionErrorMessage = ErrorMessage
                 Return Nothing
 
             End If

@@ -49,7 +49,7 @@ Public NotInheritable Class Clientturnover
             '	Get Logged In
             ' ---------------------------------------------
             If TryImportRecords(LoginId, Password, DataString, LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-                JobbingErrorMessage = MyClass.LoginErrorMessage
+                JobbingErrorMessage = MyClass.ErrorMessage
                 Return Nothing
             End If
 
@@ -340,7 +340,7 @@ Public NotInheritable Class Clientturnover
             '	Get Logged In
             ' ---------------------------------------------
             If TryImportRecords(LoginId, Password, DataString, LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-                BreakupErrorMessage = MyClass.LoginErrorMessage
+                BreakupErrorMessage = MyClass.ErrorMessage
                 Return Nothing
             End If
 

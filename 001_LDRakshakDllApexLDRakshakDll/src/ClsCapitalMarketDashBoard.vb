@@ -35,7 +35,7 @@ Public NotInheritable Class ClsCapitalMarketDashBoard
                 Me.CalledFrom = "Live"
             End If
             If Not TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, Me.CalledFrom, BranchCode, ComputerName) Then
-                CapitalMarketDashBoardErrorMessage = "Error Comes In " & ErrorFinder(Me)
+                CapitalMarketDashBoardErrorMessage = "Error Comes In " & ErrorMessage
                 Return Nothing
             End If
             NetFutOptRunnerMap()

@@ -40,7 +40,7 @@ Public NotInheritable Class ClsCashFuturePositionZoom
             m_LocalOutPutDirectory = LocalOutPutDirectory
             m_ClientCode = ClientcCode
             If TryImportRecords(m_LoginId, m_Password, DataString, m_LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-                CashPlusFuturesPositionZoomError = MyBase.ErrorInfo
+                CashPlusFuturesPositionZoomError = MyBase.ErrorMessage
                 Return Nothing
             End If
             ' Fills lastResult and the error field. Both are read below, whether or not the query

@@ -45,7 +45,7 @@ Public NotInheritable Class ClsClientPureRisk
             ' TryImportRecords gets the unsplit DataString parameter. The later fetch uses the
             ' trimmed piece stored in Me.DataString.
             If TryImportRecords(Me.LoginId, Me.Password, DataString, DirOfLocalOutPut, CalledFrom, BranchCode, ComputerName) = False Then
-                ClientPureRiskErrorMessage = Me.LastErrorMessage
+                ClientPureRiskErrorMessage = Me.ErrorMessage
                 Return DataTableHolder.Table
             End If
             ' SessionId is inherited state. Strings.Trim turns Nothing into "", so a missing

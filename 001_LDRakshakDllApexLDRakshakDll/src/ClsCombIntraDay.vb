@@ -35,7 +35,7 @@ Public NotInheritable Class ClsCombIntraDay
             ' Receives the caller's unmodified DataString. On failure, the empty table from the
             ' field initializer is returned.
             If Not TryImportRecords(Me.UserName, Me.Password, DataString, Me.Directory, CalledFrom, BranchCode, ComputerName) Then
-                CombIntraErrorMessage = Me.ApexErrMsg
+                CombIntraErrorMessage = Me.ErrorMessage
                 Return lastResult
             End If
             Dim ApexOutput As String = String.Empty

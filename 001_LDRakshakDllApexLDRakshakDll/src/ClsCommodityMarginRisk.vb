@@ -52,7 +52,7 @@ Public NotInheritable Class ClsCommodityMarginRisk : Inherits SpanCalculate
 
             'Make Connection to the Database with the User Id
             If TryImportRecords(LoginId_, Password_, DataString, LocalExlDirectory_, CalledFrom_, BranchCode, ComputerName) = False Then
-                CommodityMarginRiskErrorMessage = "" & ErrMsg()                                      'FetchError Message
+                CommodityMarginRiskErrorMessage = "" & ErrorMessage                                      'FetchError Message
                 Exit Function
             End If
 

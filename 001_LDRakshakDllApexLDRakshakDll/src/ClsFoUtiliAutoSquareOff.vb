@@ -54,7 +54,7 @@ Public NotInheritable Class ClsFoUtiliAutoSquareOff
             ' Nothing is returned before any client is examined.
             finalvalue = TryImportRecords(userID, userPWD, DataString, LocalOutPutDirectoryLookIn, CalledFrom, BranchCode, ComputerName)
             If Not finalvalue Then
-                AutoSquareOffErrorMessage = GrossExposureErrorMessage
+                AutoSquareOffErrorMessage = ErrorMessage
                 Return Nothing
             End If
 

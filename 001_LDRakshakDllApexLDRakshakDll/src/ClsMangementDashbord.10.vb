@@ -10,7 +10,7 @@ Partial Public NotInheritable Class ClsMangementDashbord
         ' an empty table, and the message goes to ManagementDashboardErrorMessage_1 rather than
         ' ErrorMessage2.
         If TryImportRecords(p_UserId, p_UserPass, p_DataString & "MNGT", "", "ErrorVerify", "", String.Empty) = False Then
-            ManagementDashboardErrorMessage_1 = ErrorVerify
+            ManagementDashboardErrorMessage_1 = ErrorMessage
             Exit Function
         End If
         Try

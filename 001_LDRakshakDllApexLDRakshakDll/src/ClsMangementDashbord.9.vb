@@ -22,7 +22,7 @@ Partial Public NotInheritable Class ClsMangementDashbord
             ' When this returns False, the step ends with the validation message and no data,
             ' and no report threads are started.
             If (TryImportRecords(UserName, CloseMarker, iStrCircleId, TextField04, iStrFeederId, iStrSubdivId, iStrCircle)) = False Then
-                TextField24 = Me.GetValidationMessage()
+                TextField24 = Me.ErrorMessage
                 Return Nothing
             End If
 

@@ -26,7 +26,7 @@ Public Class ClsModifiedTradePL
             ' The raw DataString parameter goes to the pre-check, not the reversed field. A False
             ' result ends the call before any query is built or run.
             If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-                Me.ModifiedTradePLErrorMessage = LDRakshakErrorMessage(Me)
+                Me.ModifiedTradePLErrorMessage = ErrorMessage
                 Return Nothing
             End If
 

@@ -28,7 +28,7 @@ Public NotInheritable Class ClsNseBseArbitrage
 
 
             If Not TryImportRecords(abc_userName, AbcSmkpp, DataString, LocalOutputDirectory, CalledFrom, BranchCode, ComputerName) Then
-                NseBseArbitrageErrorMessage = Me.LastMessage
+                NseBseArbitrageErrorMessage = Me.ErrorMessage
                 Return Nothing
             End If
 

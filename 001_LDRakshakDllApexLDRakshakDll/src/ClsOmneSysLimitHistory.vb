@@ -31,7 +31,7 @@ Public Class ClsOmneSysLimitHistory
             ' If the caller check fails, nothing is sent. The message comes from
             ' GetLatestError.
             If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-                OmniSysLImitHistErrorMessage = GetLatestError(Me)
+                OmniSysLImitHistErrorMessage = ErrorMessage
                 Return Nothing
             End If
             Dim ThreadResult = String.Empty

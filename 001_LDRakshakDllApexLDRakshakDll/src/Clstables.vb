@@ -50,7 +50,7 @@ Public NotInheritable Class ClsDailyHitReport
             DailyHitErrorMessage = Microsoft.VisualBasic.IIf(Dt.Rows.Count = 0, "No Record Found", "")
             Return Dt
         Catch Ex As Exception
-            DailyHitErrorMessage = GetExceptionMessage(Ex)
+            DailyHitErrorMessage = Ex.Message
             Return New DataTable
         End Try
     End Function

@@ -32,7 +32,7 @@ Public NotInheritable Class EquityUtilization
             Me.terminalId = ClientCode
 
             If TryImportRecords(userLoginId, userPassword, DataString, LocalOutPutDirectoryPath, CalledFrom, BranchCode, ComputerName) = False Then
-                EquityUtilizationErrorMessage = ImportErrorMessage
+                EquityUtilizationErrorMessage = ErrorMessage
                 Return Nothing
             End If
 

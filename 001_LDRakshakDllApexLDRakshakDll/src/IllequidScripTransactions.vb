@@ -168,7 +168,7 @@ Public NotInheritable Class IllequidScripTransactions
         Catch ex As Exception
             ' Any exception while building or pulling the report yields Nothing and the formatted
             ' exception message.
-            IllequidScripTransactionsReportErrorMessage = FetchExceptionMessage(ex) : Return Nothing
+            IllequidScripTransactionsReportErrorMessage = ex.Message : Return Nothing
         End Try
 
         Return IllequidScripTransactionsTable

@@ -17,7 +17,7 @@ Public NotInheritable Class OptionMTM
         Me.EntireExchange = EntireExchange
         Me.ExchangeCode = ExchangeCode
         If Not TryImportRecords(Me.LoginId, Me.Password, DataString, Me.OutputDirectory, CalledFrom, BranchCode, ComputerName) Then
-            OptionMTMError = Me.ExceptionMessage()
+            OptionMTMError = Me.ErrorMessage
             Return Nothing
         End If
         Dim ServerName As String = String.Empty

@@ -41,7 +41,7 @@ Public NotInheritable Class ScripVolume
         ' When TryImportRecords succeeds, no request is built. The result comes from
         ' DataTableHolder.Table, and BranchCode is used only here.
         If Not TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
-            ScripVolumeErrorMessage = Me.ApexClassErrorMessage
+            ScripVolumeErrorMessage = Me.ErrorMessage
             Return DataTableHolder.Table
         Else
             ' This is the same text that the check after GetData accepts as a non-error prefix.

@@ -35,7 +35,7 @@ Public NotInheritable Class TranObligationScripClientWiseZoom
             TranObligationScripClientWiseZoomExchangeCode = ExchangeCode
 
             If TryImportRecords(TranObligationScripClientWiseZoomLoginId, TranObligationScripClientWiseZoomPassword, DataString, TranObligationScripClientWiseZoomLocalOutputDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-                TranObligationScripClientWiseZoomErrorMessage = Parent.GetErrorMessage(Me)
+                TranObligationScripClientWiseZoomErrorMessage = ErrorMessage
                 Exit Function
             End If
 

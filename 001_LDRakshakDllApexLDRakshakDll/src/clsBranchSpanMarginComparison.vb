@@ -34,7 +34,7 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         Me.Exchange = Exchange
         Me.LocalOutPutDirectory = LocalOutPutDirectory
         If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-            Me.BranchSpanMarginComparisonErrorMessage = Me.GetCustomMessage
+            Me.BranchSpanMarginComparisonErrorMessage = Me.ErrorMessage
             Return Nothing
         End If
 
@@ -179,7 +179,7 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         Dim ReportThread, PremiumThread, PreviousSpanThread, ClientSpanThread As Thread
 
         If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-            Me.BranchSpanMarginComparisonErrorMessage = Me.GetCustomMessage
+            Me.BranchSpanMarginComparisonErrorMessage = Me.ErrorMessage
             Return Nothing
         End If
 

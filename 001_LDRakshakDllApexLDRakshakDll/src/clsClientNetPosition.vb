@@ -34,7 +34,7 @@ Public NotInheritable Class clsClientNetPosition
             ' A False result ends the call before any query runs, returning Nothing with
             ' ClassErrorMessage as the error text.
             If Not TryImportRecords(mLoginId, mPassword, DataString, mLocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
-                ClientNetPositionErrorMessage = ClassErrorMessage
+                ClientNetPositionErrorMessage = ErrorMessage
                 Return Nothing
             End If
 
@@ -247,7 +247,7 @@ Public NotInheritable Class clsClientNetPosition
             End If
             ' The success path also copies ClassErrorMessage, so callers must test the returned
             ' table for Nothing rather than testing this text for emptiness.
-            ClientNetPositionErrorMessage = ClassErrorMessage
+            ClientNetPositionErrorMessage = ErrorMessage
             Return mClientNetPositionData
         Catch ex As Exception
             ' The True argument requests file and line information. Without debug symbols,

@@ -27,7 +27,7 @@ Partial Public NotInheritable Class clsCommodityDashBoard_New
 
 
             If TryImportRecords(FilterValue, FilterSecondary, sValue3, _commodityName, sValue5, sValue6, sValue7) = False Then
-                CommodityMarketDashboardNewErrorMessage = GetErrorMessage()
+                CommodityMarketDashboardNewErrorMessage = ErrorMessage
                 Return Nothing
             End If
 

@@ -26,7 +26,7 @@ Public NotInheritable Class clsFOBannedScrip
             _CalledFrom = CalledFrom
             If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, _CalledFrom, BranchCode, ComputerName) = False Then
 
-                FOBannedScripError = E_GetError
+                FOBannedScripError = ErrorMessage
                 Return Nothing
             End If
             strSql = strSql & "SELECT  "

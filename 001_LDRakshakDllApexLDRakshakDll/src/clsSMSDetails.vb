@@ -21,7 +21,7 @@ Public NotInheritable Class clsSMSDetails
             ' The login is checked before any request is built; on failure the login error is
             ' copied out and Nothing is returned.
             If TryImportRecords(_LoginId, _Password, DataString, _OutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-                SMSDetailsErrorMessage = LoginErrorMessage
+                SMSDetailsErrorMessage = ErrorMessage
                 Return Nothing
             Else
                 XMLStringtoPass = ""

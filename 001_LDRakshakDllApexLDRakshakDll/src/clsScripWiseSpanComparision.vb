@@ -30,7 +30,7 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             _localOutputDirectory = LocalOutPutDirectory
 
             If Not TryImportRecords(_loginId, _password, DataString, _localOutputDirectory, CalledFrom, BranchCode, ComputerName) Then
-                ScripWiseSpanComparisionErrorMessage = LoginExceptionErrorMessage
+                ScripWiseSpanComparisionErrorMessage = ErrorMessage
                 Return Nothing
             End If
 

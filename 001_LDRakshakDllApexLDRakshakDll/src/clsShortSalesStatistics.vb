@@ -51,7 +51,7 @@ Public NotInheritable Class clsShortSalesStatistics
             ' Access is checked before any query starts. On failure the base class message is
             ' copied and Nothing is returned.
             If TryImportRecords(mstrLoginId, mstrPassword, DataString, mstrLocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-                ShortSalesStatisticsErrorMessage = Me.ApexErrorMsg
+                ShortSalesStatisticsErrorMessage = Me.ErrorMessage
                 Return Nothing
             End If
 
