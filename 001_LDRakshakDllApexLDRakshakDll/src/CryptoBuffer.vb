@@ -4,8 +4,9 @@ Imports System.Text
 ''' Bytes handed to and from ApexClass.LicenseSerializer: a key, an IV, plain text or cipher text.
 ''' Text reads and writes the bytes as UTF-8; Content is the bytes as hex, the form the licence
 ''' file holds and ReadLicenseFile turns back into bytes. When MaxBytes, MinBytes or StepBytes are
-''' set (the serializer sets them from the algorithm's legal key and block sizes), Bytes is cut or
-''' padded with zeros to the nearest legal length.
+''' set (the serializer sets them from the algorithm's legal key and block sizes), Bytes is cut to
+''' the nearest legal length or filled up to it by repeating its own bytes (a zero-filled key part
+''' would be a weak DES key).
 ''' </summary>
 Friend Class CryptoBuffer
     Private _bytes As Byte()
@@ -54,7 +55,9 @@ Friend Class CryptoBuffer
             End If
             If length = _bytes.Length Then Return _bytes
             Dim fitted(length - 1) As Byte
-            Array.Copy(_bytes, fitted, Math.Min(length, _bytes.Length))
+            For i As Integer = 0 To length - 1
+                If _bytes.Length > 0 Then fitted(i) = _bytes(i Mod _bytes.Length)
+            Next
             Return fitted
         End Get
         Set(ByVal value As Byte())
