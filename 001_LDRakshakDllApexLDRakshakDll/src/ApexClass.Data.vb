@@ -110,6 +110,66 @@ Partial Public MustInherit Class ApexClass
         Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
     End Function
 
+    Friend Shared Function CompanyDBCON(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function ExecuteQueryObligation(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function ExecuteSQL(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function GetCeNdotPowerData(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function GetCustomData(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function UploadSpanMarginComparison(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function ConvertToDataTableTHR(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function ExecuteQueryTable(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function FillClientInternalTradeDT(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function GetDataTableFromQuery(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function GetDataTablePapa(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function GetBhavCopyDataTable(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function ImportExcelData(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function PullDataTable(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    Friend Shared Function DownLoad(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
     ''' <summary>The message the last TryImportRecords or licence check left (ErrorMessage).</summary>
     Friend Function GetLastError() As String
         Return ErrorText

@@ -598,4 +598,12 @@ Public NotInheritable Class ClsCashFuturePosition
             SpanApplyError = String.Format(StringTable.GetString(291970), ex.Message, StringTable.GetString(34818), MethodBase.GetCurrentMethod().Name, Now)
         End Try
     End Sub
+    ''' <summary>
+    ''' Thread body: runs the SPAN calculation for the request built in CashFuturePosition. Its
+    ''' failures land in SpanErrorMessage, which the waiting loop reads.
+    ''' </summary>
+    Private Sub UpdateProgress(ByVal ParameterString As Object)
+        SPAN_Calculation(CStr(ParameterString))
+    End Sub
+
 End Class

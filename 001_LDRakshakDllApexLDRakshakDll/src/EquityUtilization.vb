@@ -340,4 +340,13 @@ Public NotInheritable Class EquityUtilization
     End Sub
 #End Region
 
+    ''' <summary>
+    ''' Thread body: runs the SPAN calculation for the login|password|data|date|terminal request
+    ''' built in FetchEquityUtilization. Its failures land in SpanErrorMessage, which the waiting
+    ''' loop reads.
+    ''' </summary>
+    Private Sub GenerateSpan(ByVal ParameterString As Object)
+        SPAN_Calculation(CStr(ParameterString))
+    End Sub
+
 End Class
