@@ -5,7 +5,7 @@ Partial Public NotInheritable Class ClsMangementDashbord
 
 
     Private Sub SendStatusReport(Strresult As String)
-        Dim arrresult() As String = Strresult.Split(CChar(GlobalClass.vbTab))
+        Dim arrresult() As String = Strresult.Split(CChar(vbTab))
         Dim spanid As String = arrresult(6)
         Dim objData As Object
         Try

@@ -97,7 +97,7 @@ Public Class ClsModifiedTradePL
 
         Catch ex As Exception
             ' Any exception, including bad input, yields Nothing with this prefixed message.
-            Me.ModifiedTradePLErrorMessage = "Error : " + OracleErrorMessage(ex)
+            Me.ModifiedTradePLErrorMessage = "Error : " + ex.Message
             Return Nothing
         End Try
     End Function

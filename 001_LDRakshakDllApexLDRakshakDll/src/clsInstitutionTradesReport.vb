@@ -84,15 +84,15 @@ Public NotInheritable Class clsInstitutionTradesReport
                 InstitutionTradesReportErrorMessage = sMessage
                 Return Nothing
             Else
-                InstitutionTradesReportErrorMessage = clsMessage.SUCCESS
+                InstitutionTradesReportErrorMessage = String.Empty
                 Return dtForwardTradeReport
             End If
 
 
         Catch ex As Exception
-            ' Any exception ends in Nothing, with the text from RaiseException kept as the error
+            ' Any exception ends in Nothing, with the exception's text kept as the error
             ' message.
-            InstitutionTradesReportErrorMessage = MyBase.RaiseException(ex)
+            InstitutionTradesReportErrorMessage = ex.Message
             Return Nothing
         End Try
     End Function
