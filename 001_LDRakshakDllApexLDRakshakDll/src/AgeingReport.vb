@@ -139,24 +139,24 @@ Partial Public Class AgeingReport
             For i = 0 To SplittedString1.Length - 1
                 Dim ApexClientCode As String = Trim(SplittedString1(i))
                 If ApexClientCode = StringTable.c3c41aec23cbec8c911f71ffa3a241027(218) Then
-                    AgeingReportZoom.ImportRow(SummaryWiseSpanNSE)
+                    AgeingReportZoom.Merge(SummaryWiseSpanNSE, False, MissingSchemaAction.Ignore)
                 ElseIf ApexClientCode = StringTable.c3c41aec23cbec8c911f71ffa3a241027(225) Then
-                    AgeingReportZoom.ImportRow(SummaryWiseSpanBSE)
+                    AgeingReportZoom.Merge(SummaryWiseSpanBSE, False, MissingSchemaAction.Ignore)
                 ElseIf ApexClientCode = StringTable.c3c41aec23cbec8c911f71ffa3a241027(232) Then
-                    ClientWiseSpanRecord.ImportRow(ClientWiseSpanNSEC)
-                    AgeingReportZoom.ImportRow(SummaryWiseSpanNSEC)
+                    ClientWiseSpanRecord.Merge(ClientWiseSpanNSEC, False, MissingSchemaAction.Ignore)
+                    AgeingReportZoom.Merge(SummaryWiseSpanNSEC, False, MissingSchemaAction.Ignore)
                 ElseIf ApexClientCode = StringTable.c3c41aec23cbec8c911f71ffa3a241027(241) Then
-                    ClientWiseSpanRecord.ImportRow(ClientWiseSpanNSEF)
-                    AgeingReportZoom.ImportRow(SummaryWiseSpanNSEF)
+                    ClientWiseSpanRecord.Merge(ClientWiseSpanNSEF, False, MissingSchemaAction.Ignore)
+                    AgeingReportZoom.Merge(SummaryWiseSpanNSEF, False, MissingSchemaAction.Ignore)
                 ElseIf ApexClientCode = StringTable.c3c41aec23cbec8c911f71ffa3a241027(250) Then
-                    ClientWiseSpanRecord.ImportRow(ClientWiseSpanCALTATRA)
-                    AgeingReportZoom.ImportRow(SummaryWiseSpanCALTATRA)
+                    ClientWiseSpanRecord.Merge(ClientWiseSpanCALTATRA, False, MissingSchemaAction.Ignore)
+                    AgeingReportZoom.Merge(SummaryWiseSpanCALTATRA, False, MissingSchemaAction.Ignore)
                 ElseIf ApexClientCode = StringTable.c3c41aec23cbec8c911f71ffa3a241027(257) Then
-                    ClientWiseSpanRecord.ImportRow(ClientWiseSpanNCDX)
-                    AgeingReportZoom.ImportRow(SummaryWiseSpanNCDX)
+                    ClientWiseSpanRecord.Merge(ClientWiseSpanNCDX, False, MissingSchemaAction.Ignore)
+                    AgeingReportZoom.Merge(SummaryWiseSpanNCDX, False, MissingSchemaAction.Ignore)
                 ElseIf ApexClientCode = StringTable.c3c41aec23cbec8c911f71ffa3a241027(266) Then
-                    ClientWiseSpanRecord.ImportRow(ClientWiseSpanMCXC)
-                    AgeingReportZoom.ImportRow(SummaryWiseSpanMCXC)
+                    ClientWiseSpanRecord.Merge(ClientWiseSpanMCXC, False, MissingSchemaAction.Ignore)
+                    AgeingReportZoom.Merge(SummaryWiseSpanMCXC, False, MissingSchemaAction.Ignore)
                 End If
 
             Next
@@ -600,6 +600,14 @@ Partial Public Class AgeingReport
         Catch ex As Exception
             SpanErrorMessageBSE = SpanErrorMessageBSE & StringTable.c3c41aec23cbec8c911f71ffa3a241027(31920) & ex.ToString()
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Thread body: runs the SPAN calculation for the client request built in LoadAgeingReport.
+    ''' Its failures land in SpanErrorMessage.
+    ''' </summary>
+    Private Sub FoClientExposureCalculator(ByVal ParameterString As Object)
+        SPAN_Calculation(CStr(ParameterString))
     End Sub
 
 End Class

@@ -53,11 +53,12 @@ Partial Public NotInheritable Class clsClientFollowup
         _decodedDataString = Singleton40.Decode(SharedHolder54.GetItem(Casestatus.Split(l_chrArrSeparator), IntConstants.GetValue(6072)))
         _outputDirectory = CaseID
 
+        Dim dtReturn As New DataTable
         ' The import result is mapped to 1 or 0 and compared with a constant. On a match, only
         ' ClientFollowupErrorMessage is set and dtReturn is returned before any entry is
         ' processed. This check also runs outside the Try.
         If If(TryImportRecords(_loginId, _password, Casestatus, _outputDirectory, CaseTitle, CaseDescription, clientFollowupcomment), 1, 0) = IntConstants.GetValue(6076) Then
-            ClientFollowupErrorMessage = IS_CLIEN_FOLLOUP_ALREADY_EXIST(Me)
+            ClientFollowupErrorMessage = ErrorMessage
             Return dtReturn
         End If
 
