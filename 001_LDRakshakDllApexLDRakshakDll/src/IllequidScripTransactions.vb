@@ -43,8 +43,8 @@ Public NotInheritable Class IllequidScripTransactions
         _TrnxDate = TransactionDate
         _DetailReport = DetailReport
 
-        ' A True result ends the call with the default message and no table.
-        If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+        ' A False result ends the call with the default message and no table.
+        If Not TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
             IllequidScripTransactionsReportErrorMessage = ReportErrorMessageDefault
             Return Nothing
         End If
@@ -168,7 +168,7 @@ Public NotInheritable Class IllequidScripTransactions
         Catch ex As Exception
             ' Any exception while building or pulling the report yields Nothing and the formatted
             ' exception message.
-            IllequidScripTransactionsReportErrorMessage = FetchExceptionMessage(ex) : Return Nothing
+            IllequidScripTransactionsReportErrorMessage = ex.Message : Return Nothing
         End Try
 
         Return IllequidScripTransactionsTable

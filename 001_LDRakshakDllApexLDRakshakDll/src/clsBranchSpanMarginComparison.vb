@@ -33,8 +33,8 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         Me.EntireExchange = EntireExchange
         Me.Exchange = Exchange
         Me.LocalOutPutDirectory = LocalOutPutDirectory
-        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
-            Me.BranchSpanMarginComparisonErrorMessage = Me.GetCustomMessage
+        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
+            Me.BranchSpanMarginComparisonErrorMessage = Me.ErrorMessage
             Return Nothing
         End If
 
@@ -178,8 +178,8 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         Dim ClientSpanArguments, PreviousSpanArguments As String
         Dim ReportThread, PremiumThread, PreviousSpanThread, ClientSpanThread As Thread
 
-        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
-            Me.BranchSpanMarginComparisonErrorMessage = Me.GetCustomMessage
+        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
+            Me.BranchSpanMarginComparisonErrorMessage = Me.ErrorMessage
             Return Nothing
         End If
 

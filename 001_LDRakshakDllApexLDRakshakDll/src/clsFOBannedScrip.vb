@@ -24,9 +24,9 @@ Public NotInheritable Class clsFOBannedScrip
             _LocalOutPutDirectory = LocalOutPutDirectory
             _TransactionDate = TransactionDate
             _CalledFrom = CalledFrom
-            If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, _CalledFrom, BranchCode, ComputerName) = True Then
+            If TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, _CalledFrom, BranchCode, ComputerName) = False Then
 
-                FOBannedScripError = E_GetError
+                FOBannedScripError = ErrorMessage
                 Return Nothing
             End If
             strSql = strSql & "SELECT  "
