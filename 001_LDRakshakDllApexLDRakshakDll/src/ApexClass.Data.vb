@@ -6,10 +6,10 @@ Partial Public MustInherit Class ApexClass
 #Region "Data access the jobs share"
 
     ' Every job hands its query and the caller's login, password and data string to one of the
-    ' functions below. They all run the query on SQL Server through SqlClient with the connection
-    ' string "Data Source={data string};User ID={login};Password={password}", fill a DataTable and
-    ' put "" (success) or the failure text in the caller's message variable. The names differ
-    ' from job to job; each is kept as its callers spell it.
+    ' functions below. They run the query (on SQL Server through SqlClient with the connection
+    ' string "Data Source={data string};User ID={login};Password={password}" unless noted), fill a
+    ' DataTable and put "" (success) or the failure text in the caller's message variable. The
+    ' names differ from job to job; each is kept as its callers spell it.
 
     Friend Shared Function SqlConnectionString(ByVal DataString As String, ByVal LoginId As String, ByVal Password As String) As String
         Return String.Format("Data Source={0};User ID={1};Password={2}", DataString, LoginId, Password)
@@ -106,12 +106,41 @@ Partial Public MustInherit Class ApexClass
         Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
     End Function
 
+    ''' <summary>
+    ''' The daily-hit query is Access SQL (#date# literals): it runs on the Access database file
+    ''' named by the data string, opened with the caller's password.
+    ''' </summary>
     Friend Shared Function GetRsFromAccessByString(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal LocalOutPutDirectory As String, ByRef ErrorMessage As String) As DataTable
-        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+        Dim table As New DataTable
+        Try
+            Using adapter As New OleDb.OleDbDataAdapter(Query, String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Jet OLEDB:Database Password={1}", DataString, Password))
+                adapter.Fill(table)
+            End Using
+            ErrorMessage = String.Empty
+        Catch ex As Exception
+            ErrorMessage = ex.Message
+        End Try
+        Return table
     End Function
 
+    ''' <summary>Clientturnover's queries are Oracle SQL: they run over AP_Oracle's connection.</summary>
     Friend Shared Function CompanyDBCON(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
-        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+        Dim table As New DataTable
+        Try
+            Dim connection As Object = AP_Oracle.OraConnection(String.Format("Data Source={0};User Id={1};Password={2};", DataString, LoginId, Password))
+            connection.Open()
+            Try
+                Dim command As Object = connection.CreateCommand()
+                command.CommandText = Query
+                table.Load(command.ExecuteReader())
+            Finally
+                connection.Close()
+            End Try
+            ErrorMessage = String.Empty
+        Catch ex As Exception
+            ErrorMessage = ex.Message
+        End Try
+        Return table
     End Function
 
     Friend Shared Function ExecuteQueryObligation(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
