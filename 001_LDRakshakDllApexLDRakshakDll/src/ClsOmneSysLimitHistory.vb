@@ -29,7 +29,7 @@ Public Class ClsOmneSysLimitHistory
             Me.TransactionDate = TransactionDate
             Me.LocalOutPutDirectory = LocalOutPutDirectory
             ' If the caller check fails, nothing is sent. The message comes from
-            ' GetLatestError.
+            ' ErrorMessage.
             If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 OmniSysLImitHistErrorMessage = ErrorMessage
                 Return Nothing

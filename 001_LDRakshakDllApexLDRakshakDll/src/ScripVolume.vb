@@ -38,7 +38,7 @@ Public NotInheritable Class ScripVolume
         _TransactionDate = TransactionDate
         _EntireExchange = EntireExchange
         _ExchangeCode = ExchangeCode
-        ' When TryImportRecords succeeds, no request is built. The result comes from
+        ' When TryImportRecords fails, no request is built. The result comes from
         ' DataTableHolder.Table, and BranchCode is used only here.
         If Not TryImportRecords(_LoginId, _Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
             ScripVolumeErrorMessage = Me.ErrorMessage

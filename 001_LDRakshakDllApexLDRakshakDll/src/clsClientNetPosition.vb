@@ -32,7 +32,7 @@ Public NotInheritable Class clsClientNetPosition
             mTransactionDate = TransactionDate
             mLocalOutPutDirectory = LocalOutPutDirectory
             ' A False result ends the call before any query runs, returning Nothing with
-            ' ClassErrorMessage as the error text.
+            ' the import's ErrorMessage as the error text.
             If Not TryImportRecords(mLoginId, mPassword, DataString, mLocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
                 ClientNetPositionErrorMessage = ErrorMessage
                 Return Nothing
@@ -245,7 +245,7 @@ Public NotInheritable Class clsClientNetPosition
                 ClientNetPositionErrorMessage = IsReportDataAvailable.Split(Chr(209))(2)
                 Return Nothing
             End If
-            ' The success path also copies ClassErrorMessage, so callers must test the returned
+            ' The success path also copies ErrorMessage, so callers must test the returned
             ' table for Nothing rather than testing this text for emptiness.
             ClientNetPositionErrorMessage = ErrorMessage
             Return mClientNetPositionData
