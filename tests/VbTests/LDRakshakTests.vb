@@ -100,4 +100,13 @@ Public Class LDRakshakTests
         Assert.StartsWith("Error while Saving in Capital MTM Risk ", message)
     End Sub
 
+    ' A job whose connection template was emptied stops when it opens the connection: the
+    ' procedure call throws to the caller before its own Try.
+    <Fact>
+    Public Sub LocalConnect_StopsAtTheEmptiedConnectionTemplate()
+        Dim message As String = Nothing
+        Assert.Throws(Of InvalidOperationException)(
+            Function() New RkDataConnect().RKDLL_LD_LocalConnect("PROC", New ArrayList(), "u", "p", "d", 0, 0, message))
+    End Sub
+
 End Class
