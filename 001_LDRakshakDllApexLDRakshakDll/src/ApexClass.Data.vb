@@ -199,6 +199,27 @@ Partial Public MustInherit Class ApexClass
         Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
     End Function
 
+    ''' <summary>The position of Find in Text (1-based), 0 when it is not there.</summary>
+    Friend Shared Function StringSearch(ByVal Text As String, ByVal Find As String) As Integer
+        Return InStr(Text, Find, CompareMethod.Binary)
+    End Function
+
+    ''' <summary>The value as text; "" for Nothing and DBNull.</summary>
+    Friend Shared Function GetDbNullData(ByVal Value As Object) As String
+        If Value Is Nothing OrElse IsDBNull(Value) Then Return String.Empty
+        Return CStr(Value)
+    End Function
+
+    ''' <summary>
+    ''' The message a failure left: a job's ErrorMessage, an exception's Message, or the text
+    ''' itself.
+    ''' </summary>
+    Friend Shared Function GetErrorKeyData(ByVal Source As Object) As String
+        If TypeOf Source Is ApexClass Then Return DirectCast(Source, ApexClass).ErrorMessage
+        If TypeOf Source Is Exception Then Return DirectCast(Source, Exception).Message
+        Return GetDbNullData(Source)
+    End Function
+
     ''' <summary>The message the last TryImportRecords or licence check left (ErrorMessage).</summary>
     Friend Function GetLastError() As String
         Return ErrorText

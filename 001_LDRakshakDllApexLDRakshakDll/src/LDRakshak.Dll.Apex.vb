@@ -42,7 +42,7 @@ Public NotInheritable Class MarketRateWatch
             txtQuery = txtQuery & "        Isnull(exchtable.Rate, 0) As MTM, Isnull(ShortMargin, 0) as ElmMargin, "
             txtQuery = txtQuery & "        Isnull(ShortMargin, 0) as FlatMargin, "
             txtQuery = txtQuery & "         '" & Chr(37492) & "' as FOType,  "
-            txtQuery = txtQuery & "         '" & Chr(297987) & "' as ExchType, "
+            txtQuery = txtQuery & "         '" & StringTable.GetString(297987) & "' as ExchType, "
             txtQuery = txtQuery & "         '' as Symbol, '' Series, 0 as StrikePrice, "
             ' Expiry holds the current date, not the contract's expiry date.
             txtQuery = txtQuery & "         0 as OptType, '" & ModuleObject.GetDateForDB(Now) & "' as Expiry, "
@@ -63,7 +63,7 @@ Public NotInheritable Class MarketRateWatch
             txtQuery = txtQuery & "         Inner join  (select * from BodStockFutures where processdate = '" & ModuleObject.GetDateForDB(dtTransactionDate) & "') BodStockFutures on  "
             txtQuery = txtQuery & "            (case when @gcgenmode =3 and @GCBodMode <> 3 then  'BSEFO' else 'BMFO' end) = BodStockFutures.Exchcode and "
             txtQuery = txtQuery & "             Exchtable.Symbol = BodStockFutures.Symbol and Exchtable.Expirydate = BodStockFutures.Expirydate    and "
-            txtQuery = txtQuery & "             Exchtable.Exchtype='" & Chr(74840) & "'  and ISNULL(ExchTable.Isdeleted,'')<>'Y'  and  ISNull(ExchTable.Group1,'')<>'Z' "
+            txtQuery = txtQuery & "             Exchtable.Exchtype='" & StringTable.GetString(74840) & "'  and ISNULL(ExchTable.Isdeleted,'')<>'Y'  and  ISNull(ExchTable.Group1,'')<>'Z' "
             txtQuery = txtQuery & "         Inner Join (Select * From ProcessMarginDetails (Nolock) where processdate = '" & ModuleObject.GetDateForDB(dtTransactionDate) & "' )ProcessMarginDetails "
             txtQuery = txtQuery & "         On "
             txtQuery = txtQuery & "         Exchtable.Symbol=ProcessMarginDetails.Symbol "
@@ -74,7 +74,7 @@ Public NotInheritable Class MarketRateWatch
             txtQuery = txtQuery & "         And Isnull(Exchtable.Isdeleted,'')<> 'Y' "
             ' When EntireExchange is set, the ExchangeCode argument is not used.
             If EntireExchange Then
-                txtQuery = txtQuery & " And Exchtable.Exchcode=" & ModuleObject.FormatField(ClientId, Chr(74840), Chr(1025125))
+                txtQuery = txtQuery & " And Exchtable.Exchcode=" & ModuleObject.FormatField(ClientId, StringTable.GetString(74840), StringTable.GetString(1025125))
             Else
                 ' Single quotes are doubled so the code stays inside the SQL literal.
                 txtQuery = txtQuery & "         And exchtable.exchcode ='" & Replace(ExchangeCode, "'", "''") & "' "
