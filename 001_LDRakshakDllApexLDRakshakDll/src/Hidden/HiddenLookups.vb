@@ -1,8 +1,10 @@
 ' STAND-IN. Hidden strings that the code reaches by number or by scrambled constant name rather than
 ' through the Support helpers: the coLic/coTable constants and their decrypt/GetEnvObjects reader
 ' (RkDataConnect.4), the language lookups (ClientExchangeBill, TransactionRegister) and the constants
-' of the Commons module (RkDataConnect.7). The tables behind them are not part of the source: every
-' member throws NotSupportedException. Nothing is decoded and no text stands in their place.
+' of the Commons module (RkDataConnect.7), and the ciphers whose keys are not in the source
+' (ClsEncrDecr, LDRakshakBase.ClsSecurity and its ENC_KEY). The tables and keys behind them are not
+' part of the source: every member throws NotSupportedException. Nothing is decoded and no text
+' stands in their place.
 
 Friend Module HiddenLookups
 
@@ -88,6 +90,36 @@ Friend Module HiddenLookups
     End Function
 
 End Module
+
+Friend NotInheritable Class ClsEncrDecr
+    Private Sub New()
+    End Sub
+
+    Friend Shared Function DecryptDirect(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ClsEncrDecr.DecryptDirect")
+    End Function
+End Class
+
+Namespace LDRakshakBase
+
+    Friend NotInheritable Class ClsSecurity
+        Private Sub New()
+        End Sub
+
+        Friend Shared Function Decrypt(ByVal ParamArray args As Object()) As String
+            Throw Support.HiddenTable.NotInSource("LDRakshakBase.ClsSecurity.Decrypt")
+        End Function
+    End Class
+
+    Friend Module Keys
+        Friend ReadOnly Property ENC_KEY As String
+            Get
+                Throw Support.HiddenTable.NotInSource("LDRakshakBase.ENC_KEY")
+            End Get
+        End Property
+    End Module
+
+End Namespace
 
 Namespace Commons
 
