@@ -199,6 +199,15 @@ Partial Public MustInherit Class ApexClass
         Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
     End Function
 
+    ''' <summary>The SQL Server connection string for a data string (the server name).</summary>
+    Friend Shared Function GetConnectionString(ByVal DataString As String) As String
+        Return "Data Source=" & DataString
+    End Function
+
+    Friend Shared Function SpanEquipStatus(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
     ''' <summary>The position of Find in Text (1-based), 0 when it is not there.</summary>
     Friend Shared Function StringSearch(ByVal Text As String, ByVal Find As String) As Integer
         Return InStr(Text, Find, CompareMethod.Binary)

@@ -3,6 +3,9 @@ Imports System.Data.SqlClient
 Partial Public MustInherit Class SpanCalculate
     Inherits ApexClass
 
+    ''' <summary>True skips the previous-SPAN load and clears its message; no caller sets it.</summary>
+    Friend clientWisePreviousSpanError As Boolean
+
     Friend Sub CalculatePreviousSpan(ByVal spanKey As String)
         Dim aSpanMode, connectionString, aCompanyId, aRegion, aEquipmentIds, aClientID, aStateCode, sqlQuery, aVoltageClass As String
         Dim spanTable As DataTable = New DataTable
