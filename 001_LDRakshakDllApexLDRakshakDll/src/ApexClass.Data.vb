@@ -199,6 +199,14 @@ Partial Public MustInherit Class ApexClass
         Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
     End Function
 
+    ''' <summary>
+    ''' The exception for a step whose logic is not in the source. A thread body puts its Message
+    ''' in the error field its job's wait loop reads (an exception would end the process there).
+    ''' </summary>
+    Friend Shared Function LogicNotInSource(ByVal Member As String) As NotSupportedException
+        Return New NotSupportedException(Member & ": its logic is not part of the source.")
+    End Function
+
     ''' <summary>The SQL Server connection string for a data string (the server name).</summary>
     Friend Shared Function GetConnectionString(ByVal DataString As String) As String
         Return "Data Source=" & DataString

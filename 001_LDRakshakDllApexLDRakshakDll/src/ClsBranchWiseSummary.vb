@@ -43,7 +43,7 @@ Partial Public NotInheritable Class ClsBranchWiseSummary
             ' A False result means the import failed, so its last error is passed back and no table
             ' is returned.
             If Not TryImportRecords(ConnectionString, _password, DataString, _outputDirectory, CalledFrom, BranchCode, ComputerName) Then
-                BranchWiseSummaryError = _LastErrorMessage
+                BranchWiseSummaryError = ErrorMessage
                 Return Nothing
             End If
 
