@@ -27,7 +27,7 @@ Partial Public NotInheritable Class ClsMangementDashbord
             End If
 
             Dim HTLined As New Thread(AddressOf BuildReportTable)
-            Dim LTLined As New Thread(AddressOf ForwardBatch)
+            Dim LTLined As New Thread(AddressOf LoadReportData)
             Dim MeterID As New Thread(AddressOf ForwardSummary)
 
             HTLined.Name = "DashboardReport"

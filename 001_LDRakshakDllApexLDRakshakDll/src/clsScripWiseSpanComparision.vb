@@ -110,7 +110,7 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             If String.Compare(Trim(ScripWiseSpanComparisionErrorMessage), "", True) <> 0 Then
                 Return Nothing
             End If
-            ZoomTable = CreateTableTemp()
+            ZoomTable = ReturnDataSetForGui()
 
             If String.Compare(Trim(_pendingErrorMessage), "", True) <> 0 Then
                 ScripWiseSpanComparisionErrorMessage = String.Concat(ScripWiseSpanComparisionErrorMessage, _pendingErrorMessage)
