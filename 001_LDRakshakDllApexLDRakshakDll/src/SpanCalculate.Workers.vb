@@ -67,4 +67,28 @@ Partial Public MustInherit Class SpanCalculate
 
 #End Region
 
+#Region "Comparison workers"
+
+    ''' <summary>
+    ''' Thread body of the SPAN comparison jobs: runs the SPAN calculation for the
+    ''' login,password,data,date request they build. Its failures land in SpanErrorMessage.
+    ''' </summary>
+    Friend Sub BuildSpanReport(ByVal ParameterString As Object)
+        SPAN_Calculation(CStr(ParameterString))
+    End Sub
+
+    ' The MTM-for-square-off and premium workers of the comparison jobs fill ClientWiseFomtm and
+    ' ClientWisePremium; what they query is not in the source, so they report that in the
+    ' fields the jobs read for them.
+
+    Friend Sub CalculateMtmForSquareOff(ByVal ParameterString As Object)
+        MtmForSquareOffWErrorMessage = LogicNotInSource("SpanCalculate.CalculateMtmForSquareOff").Message
+    End Sub
+
+    Friend Sub BuildPremiumTable(ByVal ParameterString As Object)
+        PremiumErrorMessage = LogicNotInSource("SpanCalculate.BuildPremiumTable").Message
+    End Sub
+
+#End Region
+
 End Class

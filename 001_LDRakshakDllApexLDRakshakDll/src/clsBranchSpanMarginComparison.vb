@@ -241,7 +241,7 @@ Public NotInheritable Class clsBranchSpanMarginComparison
             Return Nothing
         End If
 
-        Me.DataSetPeriods = GetPeriods(True, False, False)
+        Me.DataSetPeriods = LoadAllSpanTables(True, False, False)
         Me.lastResult = GetBranchSpanComparisonDataTable()
         If Trim(Me.ErrorDescription) <> "" Then
             Me.BranchSpanMarginComparisonErrorMessage &= Me.ErrorDescription
@@ -370,5 +370,10 @@ Public NotInheritable Class clsBranchSpanMarginComparison
 
         Return Result
     End Function
+
+    ''' <summary>The client SPAN worker; what it queries is not in the source, so it reports that where the job reads its failures.</summary>
+    Private Sub GetClientSpanCallPutTrade(ByVal ParameterString As Object)
+        MtmForSquareOffWErrorMessage = LogicNotInSource("clsBranchSpanMarginComparison.GetClientSpanCallPutTrade").Message
+    End Sub
 
 End Class

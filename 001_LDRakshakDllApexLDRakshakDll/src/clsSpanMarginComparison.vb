@@ -29,6 +29,9 @@ Public NotInheritable Class clsSpanMarginComparison
     Dim mstrExchange As String
     Dim lastResult As New DataTable
     Dim mstrLocalOutPutDirectory As String
+    ' The zoom logs in with the caller and computer of the last comparison on this instance.
+    Dim CalledFromRMS As String = String.Empty
+    Dim ComputerNameRMS As String = String.Empty
     Dim mdtSpanDataComparison As New DataTable
     Dim mdtSpanDataForDate__9931 As New DataTable
     Dim mstrErrorMessage_9931 As String = String.Empty
@@ -60,6 +63,7 @@ Public NotInheritable Class clsSpanMarginComparison
             End If
 
             mstrLocalOutPutDirectory = LocalOutPutDirectory
+            CalledFromRMS = CalledFrom : ComputerNameRMS = ComputerName
 
             ' Records must be imported before any query runs. On failure, the base class's
             ' SpanErrorMessage is passed on.
@@ -150,6 +154,7 @@ Public NotInheritable Class clsSpanMarginComparison
             End If
 
             mstrLocalOutPutDirectory = LocalOutPutDirectory
+            CalledFromRMS = CalledFrom : ComputerNameRMS = ComputerName
 
             If TryImportRecords(mstrLoginId, mstrPassword, DataString, mstrLocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 SpanMarginComparisonErrorMessage = SpanErrorMessage

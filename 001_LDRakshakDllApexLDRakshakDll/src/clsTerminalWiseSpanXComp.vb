@@ -184,4 +184,9 @@ Public NotInheritable Class clsTerminalWiseSpanXComp
         End Try
     End Sub
 
+    ''' <summary>The bhavcopy rates (table "Table": gName, SCRIP_CD, SERIES); their query is not in the source.</summary>
+    Private Function GetBhavcopyRate(ByVal First As Boolean, ByVal Second As Boolean, ByVal Third As Boolean) As DataSet
+        Throw LogicNotInSource("clsTerminalWiseSpanXComp.GetBhavcopyRate")
+    End Function
+
 End Class
