@@ -207,6 +207,16 @@ Partial Public MustInherit Class ApexClass
         Return New NotSupportedException(Member & ": its logic is not part of the source.")
     End Function
 
+    ''' <summary>The exception's message, for a job's error text.</summary>
+    Friend Shared Function GetExceptionInfo(ByVal ex As Exception) As String
+        Return ex.Message
+    End Function
+
+    ''' <summary>The exception as XML text: its message in a Message element.</summary>
+    Friend Shared Function CatchExceptionInXML(ByVal ex As Exception) As String
+        Return "<Exception><Message>" & Security.SecurityElement.Escape(ex.Message) & "</Message></Exception>"
+    End Function
+
     ''' <summary>The SQL Server connection string for a data string (the server name).</summary>
     Friend Shared Function GetConnectionString(ByVal DataString As String) As String
         Return "Data Source=" & DataString

@@ -116,4 +116,14 @@ Public Class ClsCircuitLimit
   End Function
 
 
+  ''' <summary>Sends the request table to the circuit service; the service and its reply are not in the source.</summary>
+  Private Function GetBCENResponse(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal Request As DataTable, ByVal ReportName As String, ByRef Report As String) As DataTable
+    Throw LogicNotInSource("ClsCircuitLimit.GetBCENResponse")
+  End Function
+
+  ''' <summary>The error text for a result code; its layout is not in the source.</summary>
+  Private Function GenerateErrorString(ByVal Code As String, ByVal Text As String) As String
+    Throw LogicNotInSource("ClsCircuitLimit.GenerateErrorString")
+  End Function
+
 End Class

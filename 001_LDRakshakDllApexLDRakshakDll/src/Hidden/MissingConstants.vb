@@ -21,4 +21,60 @@ Friend Module MissingConstants
         Throw Missing("GetOmniSysWebServiceUrl")
     End Function
 
+    ''' <summary>The prefix of ClsCombIntraDay's failure message.</summary>
+    Friend ReadOnly Property intCRCNotification As String
+        Get
+            Throw Missing("intCRCNotification")
+        End Get
+    End Property
+
+    ''' <summary>The text a query returns when it ended normally.</summary>
+    Friend ReadOnly Property ApexNormalEndMessage As String
+        Get
+            Throw Missing("ApexNormalEndMessage")
+        End Get
+    End Property
+
+    ''' <summary>The code ClsCombIntraDay's worker puts before an exception.</summary>
+    Friend ReadOnly Property intAPS As String
+        Get
+            Throw Missing("intAPS")
+        End Get
+    End Property
+
+    ''' <summary>The text ClsCombIntraDay's worker puts before an exception.</summary>
+    Friend ReadOnly Property gstrEXCEPTION_OCCURED As String
+        Get
+            Throw Missing("gstrEXCEPTION_OCCURED")
+        End Get
+    End Property
+
 End Module
+
+''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
+Friend NotInheritable Class ErrorCodes
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property SUCCESSFUL As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ErrorCodes.SUCCESSFUL")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property InvalidUser As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ErrorCodes.InvalidUser")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property SERVICE_UNAVIALABLE As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ErrorCodes.SERVICE_UNAVIALABLE")
+        End Get
+    End Property
+
+    Friend Shared Function GenerateErrorStructure() As DataTable
+        Throw Support.HiddenTable.NotInSource("ErrorCodes.GenerateErrorStructure")
+    End Function
+End Class

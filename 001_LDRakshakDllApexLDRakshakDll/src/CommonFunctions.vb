@@ -1,0 +1,37 @@
+''' <summary>Helpers the circuit-limit and internal-trade jobs share.</summary>
+Friend NotInheritable Class CommonFunctions
+    Private Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' A table from pipe-separated text: the first line names the columns (empty names, as after
+    ''' a trailing "|", are skipped), every further non-empty line is a row.
+    ''' </summary>
+    Friend Shared Function GetFileDSFromString(ByVal Text As String) As DataTable
+        Dim table As New DataTable
+        Dim lines As String() = Text.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        If lines.Length = 0 Then Return table
+        For Each name As String In lines(0).Split("|"c)
+            If name <> "" Then table.Columns.Add(name)
+        Next
+        For i As Integer = 1 To lines.Length - 1
+            Dim values As String() = lines(i).Split("|"c)
+            Dim row As DataRow = table.NewRow()
+            For c As Integer = 0 To Math.Min(values.Length, table.Columns.Count) - 1
+                row(c) = values(c)
+            Next
+            table.Rows.Add(row)
+        Next
+        Return table
+    End Function
+
+    ''' <summary>The name of the daily-data database for a day; the naming is not in the source.</summary>
+    Friend Shared Function GetDailyDataDatabaseToUse(ByVal Day As Date) As String
+        Throw ApexClass.LogicNotInSource("CommonFunctions.GetDailyDataDatabaseToUse")
+    End Function
+
+    ''' <summary>What the error log holds and where it is written is not in the source.</summary>
+    Friend Shared Sub writeErrorLog()
+        Throw ApexClass.LogicNotInSource("CommonFunctions.writeErrorLog")
+    End Sub
+End Class
