@@ -138,4 +138,20 @@ Public NotInheritable Class ClsStackReport : Inherits ApexClass
         End Try
     End Sub
 
+    ''' <summary>True for the executor's "" and for constDBSuccess.</summary>
+    Private Shared Function isSuccess(ByVal Message As String) As Boolean
+        Return Message = "" OrElse Message = constDBSuccess
+    End Function
+
+    ''' <summary>The status followed by its detail.</summary>
+    Private Shared Function construct(ByVal Status As String, ByVal Detail As Object) As String
+        Return String.Concat(Status, Detail)
+    End Function
+
+    ''' <summary>The source line of the frame that threw (0 without symbols).</summary>
+    Private Shared Function LineNumber(ByVal ex As Exception) As Integer
+        Dim trace As New StackTrace(ex, True)
+        Return trace.GetFrame(trace.FrameCount - 1).GetFileLineNumber()
+    End Function
+
 End Class

@@ -343,4 +343,20 @@ Public NotInheritable Class ExchangeMarginPosition
         End Try
 
     End Sub
+
+    ' The position workers talk to the SPAN component through CallSpanCom over a connection
+    ' opened by OpenConnection; the component, its connection and its request format are not in
+    ' the source, so opening stops with that message (reported by the workers' Catch blocks).
+
+    Private Function OpenConnection() As Boolean
+        Throw LogicNotInSource("ExchangeMarginPosition.OpenConnection")
+    End Function
+
+    ''' <summary>OpenConnection never opens a connection, so there is nothing to close.</summary>
+    Private Sub CloseConnection()
+    End Sub
+
+    Private Function CallSpanCom(ByVal Request As String, ByVal LoginId As String, ByVal Password As String, ByVal UCC As String, ByRef ErrorMessage As String) As DataTable
+        Throw LogicNotInSource("ExchangeMarginPosition.CallSpanCom")
+    End Function
 End Class

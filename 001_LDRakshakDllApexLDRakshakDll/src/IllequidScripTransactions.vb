@@ -174,4 +174,9 @@ Public NotInheritable Class IllequidScripTransactions
         Return IllequidScripTransactionsTable
 
     End Function
+    ''' <summary>The empty report table; its columns are not in the source.</summary>
+    Private Function FrameEmptyReportDataTable() As DataTable
+        Throw LogicNotInSource("IllequidScripTransactions.FrameEmptyReportDataTable")
+    End Function
+
 End Class

@@ -49,6 +49,41 @@ Friend Module MissingConstants
         End Get
     End Property
 
+    ''' <summary>ClsStackReport's success status.</summary>
+    Friend ReadOnly Property constDBSuccess As String
+        Get
+            Throw Missing("constDBSuccess")
+        End Get
+    End Property
+
+    ''' <summary>ClsStackReport's database-error status.</summary>
+    Friend ReadOnly Property constDBError As String
+        Get
+            Throw Missing("constDBError")
+        End Get
+    End Property
+
+    ''' <summary>ClsStackReport's exception status.</summary>
+    Friend ReadOnly Property constDBException As String
+        Get
+            Throw Missing("constDBException")
+        End Get
+    End Property
+
+    ''' <summary>The message IllequidScripTransactions gives when the login check fails.</summary>
+    Friend ReadOnly Property ReportErrorMessageDefault As String
+        Get
+            Throw Missing("ReportErrorMessageDefault")
+        End Get
+    End Property
+
+    ''' <summary>The exchange list IllequidScripTransactions puts in its IN clause for the entire exchange.</summary>
+    Friend ReadOnly Property ExchangeString As String
+        Get
+            Throw Missing("ExchangeString")
+        End Get
+    End Property
+
 End Module
 
 ''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
@@ -77,4 +112,28 @@ Friend NotInheritable Class ErrorCodes
     Friend Shared Function GenerateErrorStructure() As DataTable
         Throw Support.HiddenTable.NotInSource("ErrorCodes.GenerateErrorStructure")
     End Function
+End Class
+
+''' <summary>Validation messages of the report jobs; their texts are not part of the source.</summary>
+Friend NotInheritable Class ValidationResource
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property DataNotFound_ValidationMessage As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ValidationResource.DataNotFound_ValidationMessage")
+        End Get
+    End Property
+End Class
+
+''' <summary>The report-type values the jobs compare against; their values are not part of the source.</summary>
+Friend NotInheritable Class ConstReportType
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property Detail As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ConstReportType.Detail")
+        End Get
+    End Property
 End Class
