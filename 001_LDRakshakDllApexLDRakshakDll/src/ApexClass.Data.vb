@@ -217,6 +217,15 @@ Partial Public MustInherit Class ApexClass
         Return "<Exception><Message>" & Security.SecurityElement.Escape(ex.Message) & "</Message></Exception>"
     End Function
 
+    Friend Shared Function CreatingDataTableForSQLString(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    ''' <summary>The message the job's import step left (its ErrorMessage).</summary>
+    Friend Shared Function ApexReportsForm(ByVal Owner As ApexClass) As String
+        Return Owner.ErrorMessage
+    End Function
+
     ''' <summary>The SQL Server connection string for a data string (the server name).</summary>
     Friend Shared Function GetConnectionString(ByVal DataString As String) As String
         Return "Data Source=" & DataString

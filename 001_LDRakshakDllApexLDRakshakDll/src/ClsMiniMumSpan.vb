@@ -409,4 +409,22 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
             MinimumSpanErrorMessage = String.Format("{0},{1},{2},{3}", ex.ToString, "E10", System.Reflection.MethodBase.GetCurrentMethod().Name, LineNo)
         End Try
     End Sub
+    ''' <summary>
+    ''' Thread body: runs the SPAN calculation for the login|password|data|date|exchange|XML
+    ''' request built in MinimumSpan. Its failures land in SpanErrorMessage.
+    ''' </summary>
+    Private Sub SpanRiskFiles(ByVal ParameterString As Object)
+        SPAN_Calculation(CStr(ParameterString))
+    End Sub
+
+    ''' <summary>The SPAN result files as tables (NetOpen among them); how they are read is not in the source.</summary>
+    Private Function ListResFiles(ByVal First As Boolean, ByVal Second As Boolean, ByVal Third As Boolean) As DataSet
+        Throw LogicNotInSource("ClsMiniMumSpan.ListResFiles")
+    End Function
+
+    ''' <summary>Writes the risk file for the XML header and returns its portfolios; not in the source.</summary>
+    Private Shared Function GenRiskFile(ByVal Owner As ApexClass, ByVal Header As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef PortFolioId As String) As DataTable
+        Throw LogicNotInSource("ClsMiniMumSpan.GenRiskFile")
+    End Function
+
 End Class

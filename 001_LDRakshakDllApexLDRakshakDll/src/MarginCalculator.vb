@@ -37,7 +37,7 @@ Public NotInheritable Class MarginCalculator
             ' TryImportRecords returning False is treated as failure: the error text is copied and
             ' Nothing is returned before any calculation starts.
             If TryImportRecords(LoginId03, Password03, DataString, LocalOutPutDirectory03, CalledFrom03, BranchCode, ComputerName) = False Then
-                MarginCalculatorErrorMessage = SpanErrorMessage()
+                MarginCalculatorErrorMessage = SpanErrorMessage
                 Return Nothing
             Else
                 Dim DataString03 As String = String.Empty
@@ -58,7 +58,7 @@ Public NotInheritable Class MarginCalculator
                 End While
                 QueueThread2.Abort()
                 If SpanErrorMessage = "" = False Then
-                    MarginCalculatorErrorMessage = SpanErrorMessage()
+                    MarginCalculatorErrorMessage = SpanErrorMessage
                     Return Nothing
                 End If
 
@@ -74,6 +74,19 @@ Public NotInheritable Class MarginCalculator
             Return Nothing
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' Thread body: runs the SPAN calculation for the Chr(6)-separated request built in
+    ''' GetMarginTable. Its failures land in SpanErrorMessage.
+    ''' </summary>
+    Private Sub CalculateSpan(ByVal ParameterString As Object)
+        SPAN_Calculation(CStr(ParameterString))
+    End Sub
+
+    ''' <summary>The account statement tables (MarginAmount among them); how they are built is not in the source.</summary>
+    Private Function PositionAccountStatement(ByVal First As Boolean, ByVal Second As Boolean, ByVal Third As Boolean) As DataSet
+        Throw LogicNotInSource("MarginCalculator.PositionAccountStatement")
     End Function
 
 End Class

@@ -85,6 +85,16 @@ Friend Module HiddenLookups
         Throw Missing("LanguageLookupList")
     End Function
 
+    Friend ReadOnly Property PipeConstant As Object
+        Get
+            Throw Missing("PipeConstant")
+        End Get
+    End Property
+
+    Friend Function GetLanguageTypeCharArray(ByVal key As Object) As Char()
+        Throw Missing("GetLanguageTypeCharArray")
+    End Function
+
     Friend Function GetErrorStringFromLanguageConstantsClass(ByVal id As Integer) As String
         Throw Missing("GetErrorStringFromLanguageConstantsClass")
     End Function

@@ -137,3 +137,19 @@ Friend NotInheritable Class ConstReportType
         End Get
     End Property
 End Class
+
+''' <summary>The data-string fields and their reader used by MarginCalculator; not part of the source.</summary>
+Friend NotInheritable Class NseConstants
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property DataFilesPath As String
+        Get
+            Throw Support.HiddenTable.NotInSource("NseConstants.DataFilesPath")
+        End Get
+    End Property
+
+    Friend Shared Function GetValueFromDataString(ByVal DataString As String, ByVal Field As String) As String
+        Throw Support.HiddenTable.NotInSource("NseConstants.GetValueFromDataString")
+    End Function
+End Class
