@@ -42,3 +42,27 @@ Friend NotInheritable Class Parent
         Throw New NotSupportedException("Parent.SaveInCSV: the job's CSV output is not part of the source.")
     End Sub
 End Class
+
+Namespace SQLDatabase
+
+    Friend NotInheritable Class clsSquareOffLog
+        Private Sub New()
+        End Sub
+
+        ''' <summary>The square-off statements are Oracle SQL: they run over AP_Oracle's connection on the BO entity's database.</summary>
+        Friend Shared Function GetSquareOffLogData(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+            Return ApexClass.CompanyDBCON(Query, LoginId, Password, DataString, ErrorMessage)
+        End Function
+    End Class
+
+End Namespace
+
+''' <summary>The library's own values.</summary>
+Friend Module modLDRakshak
+    ''' <summary>The library's version, as its assembly carries it.</summary>
+    Friend ReadOnly Property c_LDRakshakVersion As String
+        Get
+            Return GetType(ApexClass).Assembly.GetName().Version.ToString()
+        End Get
+    End Property
+End Module

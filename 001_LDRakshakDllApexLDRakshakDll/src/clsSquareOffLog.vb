@@ -5,6 +5,7 @@ Public NotInheritable Class clsSquareOffLog
     Private m_LoginId, m_Password, m_BOEnity As String
     Private m_TransactionDate As Date
     Private m_LocalOutPutDirectory As String = String.Empty
+    Private m_UserId, m_ComputerName, m_BranchCode, m_CalledFrom As String
 
     Public Function SquareOffLog(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As Date, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String) As DataTable
         Try
@@ -15,6 +16,7 @@ Public NotInheritable Class clsSquareOffLog
             m_BOEnity = DataString.Split(New Char() {"K"c}).ElementAt(1).Trim()
             m_TransactionDate = TransactionDate
             m_LocalOutPutDirectory = LocalOutPutDirectory
+            m_UserId = LoginId : m_ComputerName = ComputerName : m_BranchCode = BranchCode : m_CalledFrom = CalledFrom
 
             Dim Query As String = String.Empty
             If TryImportRecords(m_LoginId, m_Password, DataString, m_LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then

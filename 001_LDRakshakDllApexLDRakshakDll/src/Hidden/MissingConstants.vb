@@ -153,3 +153,39 @@ Friend NotInheritable Class NseConstants
         Throw Support.HiddenTable.NotInSource("NseConstants.GetValueFromDataString")
     End Function
 End Class
+
+''' <summary>The square-off log job's messages; their texts are not part of the source.</summary>
+Friend NotInheritable Class clsModule
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property m_BOErrorInSquareOffDataGeneration As String
+        Get
+            Throw Support.HiddenTable.NotInSource("clsModule.m_BOErrorInSquareOffDataGeneration")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property m_NoExceptionOccured As String
+        Get
+            Throw Support.HiddenTable.NotInSource("clsModule.m_NoExceptionOccured")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property m_ClsSquareOffLogExpMsg As String
+        Get
+            Throw Support.HiddenTable.NotInSource("clsModule.m_ClsSquareOffLogExpMsg")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property m_ExpMsg1 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("clsModule.m_ExpMsg1")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property m_ExpMsg2 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("clsModule.m_ExpMsg2")
+        End Get
+    End Property
+End Class
