@@ -199,6 +199,42 @@ Partial Public MustInherit Class ApexClass
         Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
     End Function
 
+    ''' <summary>
+    ''' The exception for a step whose logic is not in the source. A thread body puts its Message
+    ''' in the error field its job's wait loop reads (an exception would end the process there).
+    ''' </summary>
+    Friend Shared Function LogicNotInSource(ByVal Member As String) As NotSupportedException
+        Return New NotSupportedException(Member & ": its logic is not part of the source.")
+    End Function
+
+    ''' <summary>The exception's message, for a job's error text.</summary>
+    Friend Shared Function GetExceptionInfo(ByVal ex As Exception) As String
+        Return ex.Message
+    End Function
+
+    ''' <summary>The exception as XML text: its message in a Message element.</summary>
+    Friend Shared Function CatchExceptionInXML(ByVal ex As Exception) As String
+        Return "<Exception><Message>" & Security.SecurityElement.Escape(ex.Message) & "</Message></Exception>"
+    End Function
+
+    Friend Shared Function CreatingDataTableForSQLString(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
+    ''' <summary>The message the job's import step left (its ErrorMessage).</summary>
+    Friend Shared Function ApexReportsForm(ByVal Owner As ApexClass) As String
+        Return Owner.ErrorMessage
+    End Function
+
+    ''' <summary>The SQL Server connection string for a data string (the server name).</summary>
+    Friend Shared Function GetConnectionString(ByVal DataString As String) As String
+        Return "Data Source=" & DataString
+    End Function
+
+    Friend Shared Function SpanEquipStatus(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+    End Function
+
     ''' <summary>The position of Find in Text (1-based), 0 when it is not there.</summary>
     Friend Shared Function StringSearch(ByVal Text As String, ByVal Find As String) As Integer
         Return InStr(Text, Find, CompareMethod.Binary)

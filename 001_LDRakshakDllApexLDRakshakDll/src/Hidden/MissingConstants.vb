@@ -1,0 +1,191 @@
+' STAND-IN. Constants, settings and lookups the jobs read by name whose values are not part of the
+' source (no file declares them and no caller shows their text). Every member throws
+' NotSupportedException: the hidden table is not part of the source. Nothing is decoded and no
+' text stands in their place.
+
+Friend Module MissingConstants
+
+    Private Function Missing(ByVal member As String) As NotSupportedException
+        Return Support.HiddenTable.NotInSource(member)
+    End Function
+
+    ''' <summary>The date format ClsCashIntraDay writes the trade date in.</summary>
+    Friend ReadOnly Property DateFormat As String
+        Get
+            Throw Missing("DateFormat")
+        End Get
+    End Property
+
+    ''' <summary>The address of the limit-history web service.</summary>
+    Friend Function GetOmniSysWebServiceUrl() As String
+        Throw Missing("GetOmniSysWebServiceUrl")
+    End Function
+
+    ''' <summary>The prefix of ClsCombIntraDay's failure message.</summary>
+    Friend ReadOnly Property intCRCNotification As String
+        Get
+            Throw Missing("intCRCNotification")
+        End Get
+    End Property
+
+    ''' <summary>The text a query returns when it ended normally.</summary>
+    Friend ReadOnly Property ApexNormalEndMessage As String
+        Get
+            Throw Missing("ApexNormalEndMessage")
+        End Get
+    End Property
+
+    ''' <summary>The code ClsCombIntraDay's worker puts before an exception.</summary>
+    Friend ReadOnly Property intAPS As String
+        Get
+            Throw Missing("intAPS")
+        End Get
+    End Property
+
+    ''' <summary>The text ClsCombIntraDay's worker puts before an exception.</summary>
+    Friend ReadOnly Property gstrEXCEPTION_OCCURED As String
+        Get
+            Throw Missing("gstrEXCEPTION_OCCURED")
+        End Get
+    End Property
+
+    ''' <summary>ClsStackReport's success status.</summary>
+    Friend ReadOnly Property constDBSuccess As String
+        Get
+            Throw Missing("constDBSuccess")
+        End Get
+    End Property
+
+    ''' <summary>ClsStackReport's database-error status.</summary>
+    Friend ReadOnly Property constDBError As String
+        Get
+            Throw Missing("constDBError")
+        End Get
+    End Property
+
+    ''' <summary>ClsStackReport's exception status.</summary>
+    Friend ReadOnly Property constDBException As String
+        Get
+            Throw Missing("constDBException")
+        End Get
+    End Property
+
+    ''' <summary>The message IllequidScripTransactions gives when the login check fails.</summary>
+    Friend ReadOnly Property ReportErrorMessageDefault As String
+        Get
+            Throw Missing("ReportErrorMessageDefault")
+        End Get
+    End Property
+
+    ''' <summary>The exchange list IllequidScripTransactions puts in its IN clause for the entire exchange.</summary>
+    Friend ReadOnly Property ExchangeString As String
+        Get
+            Throw Missing("ExchangeString")
+        End Get
+    End Property
+
+End Module
+
+''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
+Friend NotInheritable Class ErrorCodes
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property SUCCESSFUL As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ErrorCodes.SUCCESSFUL")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property InvalidUser As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ErrorCodes.InvalidUser")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property SERVICE_UNAVIALABLE As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ErrorCodes.SERVICE_UNAVIALABLE")
+        End Get
+    End Property
+
+    Friend Shared Function GenerateErrorStructure() As DataTable
+        Throw Support.HiddenTable.NotInSource("ErrorCodes.GenerateErrorStructure")
+    End Function
+End Class
+
+''' <summary>Validation messages of the report jobs; their texts are not part of the source.</summary>
+Friend NotInheritable Class ValidationResource
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property DataNotFound_ValidationMessage As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ValidationResource.DataNotFound_ValidationMessage")
+        End Get
+    End Property
+End Class
+
+''' <summary>The report-type values the jobs compare against; their values are not part of the source.</summary>
+Friend NotInheritable Class ConstReportType
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property Detail As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ConstReportType.Detail")
+        End Get
+    End Property
+End Class
+
+''' <summary>The data-string fields and their reader used by MarginCalculator; not part of the source.</summary>
+Friend NotInheritable Class NseConstants
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property DataFilesPath As String
+        Get
+            Throw Support.HiddenTable.NotInSource("NseConstants.DataFilesPath")
+        End Get
+    End Property
+
+    Friend Shared Function GetValueFromDataString(ByVal DataString As String, ByVal Field As String) As String
+        Throw Support.HiddenTable.NotInSource("NseConstants.GetValueFromDataString")
+    End Function
+End Class
+
+''' <summary>The square-off log job's messages; their texts are not part of the source.</summary>
+Friend NotInheritable Class clsModule
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property m_BOErrorInSquareOffDataGeneration As String
+        Get
+            Throw Support.HiddenTable.NotInSource("clsModule.m_BOErrorInSquareOffDataGeneration")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property m_NoExceptionOccured As String
+        Get
+            Throw Support.HiddenTable.NotInSource("clsModule.m_NoExceptionOccured")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property m_ClsSquareOffLogExpMsg As String
+        Get
+            Throw Support.HiddenTable.NotInSource("clsModule.m_ClsSquareOffLogExpMsg")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property m_ExpMsg1 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("clsModule.m_ExpMsg1")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property m_ExpMsg2 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("clsModule.m_ExpMsg2")
+        End Get
+    End Property
+End Class
