@@ -1,0 +1,28 @@
+// Stand-in: compile-time stand-in for the DevExpress WPF library, written from the project's own uses.
+// It holds values only; no rendering or behaviour.
+
+namespace DevExpress.Spreadsheet
+{
+    public interface Worksheet
+    {
+        string Name { get; set; }
+        DevExpress.Spreadsheet.Range GetDataRange();
+    }
+
+    public static partial class WorksheetExtensions
+    {
+        public static object CreateDataTableExporter(this DevExpress.Spreadsheet.Worksheet sheet, params object[] args) { return default(object); }
+        public static System.Data.DataTable CreateDataTable(this DevExpress.Spreadsheet.Worksheet sheet, DevExpress.Spreadsheet.Range range, bool rangeHasHeaders) { return default(System.Data.DataTable); }
+    }
+
+    public interface Range
+    {
+    }
+}
+
+namespace DevExpress.Spreadsheet.Export
+{
+    public static partial class DataTableExporterExtensions
+    {
+    }
+}

@@ -1,0 +1,7 @@
+// Stand-in: compile-time stand-in for the DevExpress WPF library, written from the project's own uses.
+// It holds values only; no rendering or behaviour.
+
+namespace DevExpress.XtraGrid
+{
+    public enum ColumnSortMode { Custom }
+}
