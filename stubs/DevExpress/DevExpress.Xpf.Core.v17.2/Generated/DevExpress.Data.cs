@@ -21,15 +21,13 @@ namespace DevExpress.Data
 
     public enum UnboundColumnType { Integer, String, Decimal, DateTime, Bound }
 
-    public enum CustomSummaryProcess { Start, Calculate }
-
     public enum SummaryItemType { Sum, Count, Custom }
 
     public delegate void CustomSummaryEventHandler(object sender, DevExpress.Data.CustomSummaryEventArgs e);
 
     public enum ColumnSortOrder { Ascending, None }
 
-    public interface IDataColumnInfo
+    public partial interface IDataColumnInfo
     {
     }
 

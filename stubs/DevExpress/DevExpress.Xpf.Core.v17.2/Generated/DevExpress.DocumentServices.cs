@@ -1,25 +1,13 @@
 // Stand-in: compile-time stand-in for the DevExpress WPF library, written from the project's own uses.
 // It holds values only; no rendering or behaviour.
 
-namespace DevExpress.DocumentServices.ServiceModel
-{
-    public interface IClientParameter
-    {
-        object Value { get; set; }
-    }
-
-    public interface IParameterContainer
-    {
-    }
-}
-
 namespace DevExpress.DocumentServices.ServiceModel.Client
 {
-    public interface IAsyncReportService
+    public partial interface IAsyncReportService
     {
     }
 
-    public interface IReportServiceClientFactory
+    public partial interface IReportServiceClientFactory
     {
     }
 
@@ -27,7 +15,7 @@ namespace DevExpress.DocumentServices.ServiceModel.Client
     {
     }
 
-    public interface IReportServiceClient
+    public partial interface IReportServiceClient
     {
     }
 }

@@ -3,12 +3,12 @@
 
 namespace DevExpress.Office.Services
 {
-    public interface IUriStreamService
+    public partial interface IUriStreamService
     {
         void RegisterProvider(DevExpress.Office.Services.IUriStreamProvider provider);
     }
 
-    public interface IUriStreamProvider
+    public partial interface IUriStreamProvider
     {
     }
 }

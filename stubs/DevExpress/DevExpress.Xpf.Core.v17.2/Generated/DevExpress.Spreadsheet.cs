@@ -3,7 +3,7 @@
 
 namespace DevExpress.Spreadsheet
 {
-    public interface Worksheet
+    public partial interface Worksheet
     {
         string Name { get; set; }
         DevExpress.Spreadsheet.Range GetDataRange();
@@ -11,18 +11,11 @@ namespace DevExpress.Spreadsheet
 
     public static partial class WorksheetExtensions
     {
-        public static object CreateDataTableExporter(this DevExpress.Spreadsheet.Worksheet sheet, params object[] args) { return default(object); }
+        public static DevExpress.Spreadsheet.Export.DataTableExporter CreateDataTableExporter(this DevExpress.Spreadsheet.Worksheet sheet, params object[] args) { return default(DevExpress.Spreadsheet.Export.DataTableExporter); }
         public static System.Data.DataTable CreateDataTable(this DevExpress.Spreadsheet.Worksheet sheet, DevExpress.Spreadsheet.Range range, bool rangeHasHeaders) { return default(System.Data.DataTable); }
     }
 
-    public interface Range
-    {
-    }
-}
-
-namespace DevExpress.Spreadsheet.Export
-{
-    public static partial class DataTableExporterExtensions
+    public partial interface Range
     {
     }
 }

@@ -38,7 +38,7 @@ namespace DevExpress.Xpf.Bars
     [System.Windows.Markup.ContentProperty("Items")]
     public partial class GalleryItemGroup : System.Windows.FrameworkContentElement
     {
-        public System.Collections.ObjectModel.ObservableCollection<object> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
+        public System.Collections.ObjectModel.ObservableCollection<DevExpress.Xpf.Bars.GalleryItem> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<DevExpress.Xpf.Bars.GalleryItem>();
     }
 
     public partial class BarButtonItemLink : DevExpress.Xpf.Bars.BarItemLink

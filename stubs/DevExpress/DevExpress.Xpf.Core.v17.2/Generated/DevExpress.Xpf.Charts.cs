@@ -186,7 +186,7 @@ namespace DevExpress.Xpf.Charts
     {
     }
 
-    public partial class Title : System.Windows.Controls.Control
+    public partial class Title : System.Windows.Controls.ContentControl
     {
     }
 
@@ -195,6 +195,10 @@ namespace DevExpress.Xpf.Charts
     }
 
     public partial class SeriesPoint
+    {
+    }
+
+    public partial class SeriesSeriesPointsAction
     {
     }
 }

@@ -6,10 +6,10 @@ namespace DevExpress.Xpf.Core
     public partial class DXTabItem : System.Windows.Controls.HeaderedContentControl
     {
         public bool IsSelected { get; set; }
-        public bool AllowHide { get; set; }
+        public DevExpress.Utils.DefaultBoolean AllowHide { get; set; }
     }
 
-    public partial class DXTabControl : System.Windows.Controls.ItemsControl
+    public partial class DXTabControl : DevExpress.Xpf.Core.Native.SelectorBase<DevExpress.Xpf.Core.DXTabControl, DevExpress.Xpf.Core.DXTabItem>
     {
         public int SelectedIndex { get; set; }
         public object SelectedItem { get; set; }
@@ -19,7 +19,7 @@ namespace DevExpress.Xpf.Core
         public event DevExpress.Xpf.Core.TabControlTabHidingEventHandler TabHiding;
         public event DevExpress.Xpf.Core.TabControlSelectionChangingEventHandler SelectionChanging;
         public DevExpress.Xpf.Core.DXTabItem GetTabItem(int index) { return default(DevExpress.Xpf.Core.DXTabItem); }
-        public void HideTabItem(object item) { }
+        public void HideTabItem(object item, params object[] args) { }
         public DevExpress.Xpf.Core.TabContentCacheMode TabContentCacheMode { get; set; }
     }
 
@@ -86,11 +86,6 @@ namespace DevExpress.Xpf.Core
     {
     }
 
-    public partial class Format
-    {
-        public System.Windows.Media.Brush Foreground { get; set; }
-    }
-
     public delegate void ThemeChangedRoutedEventHandler(System.Windows.DependencyObject sender, DevExpress.Xpf.Core.ThemeChangedRoutedEventArgs e);
 
     public partial class WaitIndicator : System.Windows.Controls.ContentControl
@@ -140,7 +135,9 @@ namespace DevExpress.Xpf.Core
 
     public enum ScrollAnimationMode { EaseInOut }
 
-    public enum MessageBoxResult { None }
+    public partial class PopupBase : System.Windows.Controls.Primitives.Popup
+    {
+    }
 }
 
 namespace DevExpress.Xpf.Core.ConditionalFormatting
@@ -162,15 +159,10 @@ namespace DevExpress.Xpf.Core.Native
         public static System.Windows.FrameworkElement FindElement(System.Windows.FrameworkElement root, System.Predicate<System.Windows.FrameworkElement> predicate) { return default(System.Windows.FrameworkElement); }
         public static void ForEachElement(System.Windows.FrameworkElement root, System.Action<System.Windows.FrameworkElement> action) { }
         public static T FindParentObject<T>(System.Windows.DependencyObject child) { return default(T); }
-        public static System.Windows.FrameworkElement FindElementByType(System.Windows.FrameworkElement root, System.Type type) { return default(System.Windows.FrameworkElement); }
+        public static T FindElementByType<T>(System.Windows.FrameworkElement root) { return default(T); }
         public static bool IsChildElement(System.Windows.DependencyObject root, System.Windows.DependencyObject element) { return default(bool); }
         public static T FindLayoutOrVisualParentObject<T>(System.Windows.DependencyObject child) { return default(T); }
         public static bool IsChildElementEx(System.Windows.DependencyObject root, System.Windows.DependencyObject element) { return default(bool); }
-    }
-
-    public partial class SelectorBase
-    {
-        public int SelectedIndex { get; set; }
     }
 
     public partial class SaveFileDialog

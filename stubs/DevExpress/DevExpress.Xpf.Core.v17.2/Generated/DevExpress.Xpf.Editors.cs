@@ -41,7 +41,6 @@ namespace DevExpress.Xpf.Editors
         public static readonly System.Windows.DependencyProperty MaskUseAsDisplayFormatProperty = null;
         public static readonly System.Windows.DependencyProperty NullTextProperty = null;
         public bool ValidateOnTextInput { get; set; }
-        public object EditStrategy { get; set; }
         public static readonly System.Windows.DependencyProperty DisplayFormatStringProperty = null;
         public bool SelectAllOnGotFocus { get; set; }
         public static readonly System.Windows.DependencyProperty MaskTypeProperty = null;
@@ -66,7 +65,6 @@ namespace DevExpress.Xpf.Editors
         public string SelectedText { get; set; }
         public event System.Windows.Controls.SelectionChangedEventHandler PopupContentSelectionChanged;
         public event System.EventHandler<DevExpress.Xpf.Editors.EditValueChangingEventArgs> EditValueChanging;
-        public int GetIndexByKeyValue(object key) { return default(int); }
         public object GetDisplayValue(object editValue) { return default(object); }
         public bool AutoComplete { get; set; }
         public string EditText { get; set; }
@@ -177,7 +175,7 @@ namespace DevExpress.Xpf.Editors
 
     public partial class ButtonInfo : System.Windows.FrameworkContentElement
     {
-        public static event System.Windows.RoutedEventHandler Click;
+        public event System.Windows.RoutedEventHandler Click;
         public DevExpress.Xpf.Editors.GlyphKind GlyphKind { get; set; }
         public object Content { get; set; }
         public bool IsLeft { get; set; }
@@ -242,7 +240,7 @@ namespace DevExpress.Xpf.Editors
 
     public partial class CheckedComboBoxStyleSettings : DevExpress.Xpf.Editors.BaseEditStyleSettings
     {
-        public object GetItemContainerStyle(params object[] args) { return default(object); }
+        public virtual System.Windows.Style GetItemContainerStyle(DevExpress.Xpf.Editors.LookUpEditBase editor) { return default(System.Windows.Style); }
     }
 
     public partial class PasswordBoxEdit : DevExpress.Xpf.Editors.TextEditBase
@@ -335,7 +333,7 @@ namespace DevExpress.Xpf.Editors
 
     public static partial class ValidationService
     {
-        public static System.Collections.Generic.IList<object> GetValidationErrors(System.Windows.DependencyObject obj) { return default(System.Collections.Generic.IList<object>); }
+        public static System.Collections.ObjectModel.ReadOnlyObservableCollection<DevExpress.Xpf.Editors.Validation.BaseValidationError> GetValidationErrors(System.Windows.DependencyObject obj) { return default(System.Collections.ObjectModel.ReadOnlyObservableCollection<DevExpress.Xpf.Editors.Validation.BaseValidationError>); }
         public static readonly System.Windows.DependencyProperty IsValidationContainerProperty = null;
     }
 
@@ -355,10 +353,6 @@ namespace DevExpress.Xpf.Editors
     }
 
     public enum EditSettingsHorizontalAlignment { Center, Left, Right }
-
-    public partial class LookUpEdit : DevExpress.Xpf.Editors.LookUpEditBase
-    {
-    }
 
     public partial class BaseEditStyleSettings : System.Windows.FrameworkContentElement
     {
@@ -406,15 +400,9 @@ namespace DevExpress.Xpf.Editors.DataPager
 
 namespace DevExpress.Xpf.Editors.ExpressionEditor
 {
-    public partial class ExpressionEditorControl : System.Windows.Controls.Control
-    {
-    }
-
     public enum ExpressionEditorMode { AdvancedUnbound }
 
-    public partial class ExpressionEditorCreatedEventArgsBase : System.Windows.RoutedEventArgs
-    {
-    }
+    public delegate void ExpressionEditorDialogClosedDelegate(string expression);
 }
 
 namespace DevExpress.Xpf.Editors.Helpers

@@ -17,7 +17,7 @@ namespace DevExpress.Xpf.Grid
         public object CurrentItem { get; set; }
         public DevExpress.Xpf.Grid.GridSummaryItemCollection GroupSummary { get; } = new DevExpress.Xpf.Grid.GridSummaryItemCollection();
         public object GetFocusedRowCellValue(object column) { return default(object); }
-        public bool AutoGenerateColumns { get; set; }
+        public DevExpress.Xpf.Grid.AutoGenerateColumnsMode AutoGenerateColumns { get; set; }
         public bool IsValidRowHandle(int rowHandle) { return default(bool); }
         public object GetFocusedRow() { return default(object); }
         public event DevExpress.Xpf.Grid.CurrentItemChangedEventHandler CurrentItemChanged;
@@ -48,10 +48,10 @@ namespace DevExpress.Xpf.Grid
         public event DevExpress.Xpf.Grid.CustomColumnSortEventHandler CustomColumnSort;
         public int[] GetSelectedRowHandles() { return default(int[]); }
         public bool AllowLiveDataShaping { get; set; }
-        public static bool AutoFilterRowHandle { get; set; }
+        public static int AutoFilterRowHandle { get; set; }
         public void ExpandAllGroups() { }
         public bool ShowGroupPanel { get; set; }
-        public object StartSorting { get; set; }
+        public event System.Windows.RoutedEventHandler StartSorting;
         public object GetTotalSummaryValue(DevExpress.Xpf.Grid.GridSummaryItem item) { return default(object); }
         public bool ShowTotalSummary { get; set; }
         public bool ShowBandsPanel { get; set; }
@@ -67,7 +67,7 @@ namespace DevExpress.Xpf.Grid
         public object FilterCriteria { get; set; }
         public static readonly System.Windows.DependencyProperty CurrentItemProperty = null;
         public static readonly System.Windows.DependencyProperty TotalSummarySourceProperty = null;
-        public object GetRowState(int rowHandle) { return default(object); }
+        public System.Windows.DependencyObject GetRowState(int rowHandle, params object[] args) { return default(System.Windows.DependencyObject); }
         public void CollapseAllGroups() { }
         public bool KeepCentered { get; set; }
         public static readonly System.Windows.DependencyProperty GroupSummarySourceProperty = null;
@@ -84,33 +84,6 @@ namespace DevExpress.Xpf.Grid
 
     public partial class GridColumn : DevExpress.Xpf.Grid.ColumnBase
     {
-        public bool AllowEditing { get; set; }
-        public double Width { get; set; }
-        public bool Visible { get; set; }
-        public bool ReadOnly { get; set; }
-        public event DevExpress.Xpf.Grid.GridCellValidationEventHandler Validate;
-        public System.Windows.DataTemplate HeaderTemplate { get; set; }
-        public bool ShowInColumnChooser { get; set; }
-        public int VisibleIndex { get; set; }
-        public bool AllowFocus { get; set; }
-        public System.Windows.DataTemplate CellTemplate { get; set; }
-        public object HeaderToolTip { get; set; }
-        public DevExpress.Xpf.Grid.FilterPopupMode FilterPopupMode { get; set; }
-        public bool TabStop { get; set; }
-        public System.Windows.HorizontalAlignment HorizontalHeaderContentAlignment { get; set; }
-        public bool AllowUnboundExpressionEditor { get; set; }
-        public string TotalSummaryText { get; set; }
-        public DevExpress.Xpf.Grid.GridColumnWidthMode WidthMode { get; set; }
-        public object HeaderCaption { get; set; }
-        public double MinWidth { get; set; }
-        public DevExpress.Data.ColumnSortOrder SortOrder { get; set; }
-        public DevExpress.Xpf.Grid.DataViewBase View { get; set; }
-        public System.Windows.Data.BindingBase Binding { get; set; }
-        public bool AllowMoving { get; set; }
-        public DevExpress.Xpf.Grid.AutoFilterCondition AutoFilterCondition { get; set; }
-        public System.Windows.DataTemplate EditTemplate { get; set; }
-        public bool AllowColumnFiltering { get; set; }
-        public DevExpress.Xpf.Grid.FixedStyle Fixed { get; set; }
     }
 
     public partial class CellValueChangedEventArgs : DevExpress.Xpf.Grid.CellValueEventArgs
@@ -122,50 +95,35 @@ namespace DevExpress.Xpf.Grid
 
     public partial class TableView : DevExpress.Xpf.Grid.GridViewBase
     {
-        public bool AllowEditing { get; set; }
-        public bool ShowGroupPanel { get; set; }
         public event DevExpress.Xpf.Grid.CellValueChangedEventHandler CellValueChanging;
         public bool AutoWidth { get; set; }
         public System.Windows.Controls.ScrollBarVisibility HorizontalScrollbarVisibility { get; set; }
         public DevExpress.Xpf.Editors.Validation.BaseValidationError ValidationError { get; set; }
-        public void MoveLastRow(params object[] args) { }
         public event DevExpress.Xpf.Grid.RowDoubleClickEventHandler RowDoubleClick;
-        public void CloseEditor(params object[] args) { }
-        public System.Collections.ObjectModel.ObservableCollection<object> RowCellMenuCustomizations { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
-        public DevExpress.Xpf.Grid.RowData FocusedRowData { get; set; }
+        public DevExpress.Xpf.Bars.BarManagerActionCollection RowCellMenuCustomizations { get; } = new DevExpress.Xpf.Bars.BarManagerActionCollection();
         public event DevExpress.Xpf.Grid.FocusedRowChangedEventHandler FocusedRowChanged;
         public System.Collections.ObjectModel.ObservableCollection<object> FormatConditions { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
         public event DevExpress.Xpf.Grid.RowEventHandler RowUpdated;
-        public void DeleteRow(int rowHandle) { }
         public System.Windows.Style PrintColumnHeaderStyle { get; set; }
         public bool ShowGroupedColumns { get; set; }
-        public bool ShowTotalSummary { get; set; }
         public bool IsRowCellMenuEnabled { get; set; }
-        public object FocusedRow { get; set; }
-        public void MoveFirstRow(params object[] args) { }
         public bool ShowAutoFilterRow { get; set; }
         public double FixedLineWidth { get; set; }
         public object QueryMoveNextRowOnTabKey { get; set; }
-        public DevExpress.Xpf.Editors.BaseEdit ActiveEditor { get; set; }
         public bool IsTabKeyNavigation { get; set; }
         public System.Windows.DataTemplate DataRowTemplate { get; set; }
         public DevExpress.Xpf.Grid.GroupSummaryDisplayMode PrintGroupSummaryDisplayMode { get; set; }
-        public void MoveNextRow(params object[] args) { }
         public System.Windows.Style PrintCellStyle { get; set; }
         public bool ShowIndicator { get; set; }
         public bool PrintAllGroups { get; set; }
-        public DevExpress.Xpf.Grid.GridViewNavigationStyle NavigationStyle { get; set; }
         public object TabKeyNavigation { get; set; }
-        public bool ShowGridMenu { get; set; }
+        public event DevExpress.Xpf.Grid.GridMenuEventHandler ShowGridMenu;
         public bool PrintAutoWidth { get; set; }
         public double RowMinHeight { get; set; }
         public DevExpress.Xpf.Grid.GroupSummaryDisplayMode GroupSummaryDisplayMode { get; set; }
         public double IndicatorWidth { get; set; }
         public void ExportToXlsx(params object[] args) { }
-        public void PostEditor(params object[] args) { }
-        public DevExpress.Xpf.Grid.GridColumn FocusedColumn { get; set; }
         public bool AllowBestFit { get; set; }
-        public void ValidateEditor(params object[] args) { }
         public double HeaderPanelMinHeight { get; set; }
     }
 
@@ -189,10 +147,6 @@ namespace DevExpress.Xpf.Grid
 
     public delegate void CellValueChangedEventHandler(object sender, DevExpress.Xpf.Grid.CellValueChangedEventArgs e);
 
-    public partial class GridColumnCollection : System.Collections.ObjectModel.ObservableCollection<DevExpress.Xpf.Grid.GridColumn>
-    {
-    }
-
     [System.Windows.Markup.ContentProperty("Columns")]
     public partial class TreeListControl : DevExpress.Xpf.Grid.GridDataControlBase
     {
@@ -200,7 +154,7 @@ namespace DevExpress.Xpf.Grid
         public DevExpress.Xpf.Grid.GridColumnCollection Columns { get; } = new DevExpress.Xpf.Grid.GridColumnCollection();
     }
 
-    public partial class GridCellMenuInfo
+    public partial class GridCellMenuInfo : DevExpress.Xpf.Grid.GridMenuInfo
     {
         public DevExpress.Xpf.Grid.RowData Row { get; set; }
         public DevExpress.Xpf.Grid.GridColumn Column { get; set; }
@@ -219,7 +173,7 @@ namespace DevExpress.Xpf.Grid
         public bool ShowLoadingPanel { get; set; }
         public static bool AllowInfiniteGridSize { get; set; }
         public string FilterString { get; set; }
-        public DevExpress.Xpf.Grid.GridColumn CurrentColumn { get; set; }
+        public DevExpress.Xpf.Grid.ColumnBase CurrentColumn { get; set; }
     }
 
     public delegate void RowDoubleClickEventHandler(object sender, DevExpress.Xpf.Grid.RowDoubleClickEventArgs e);
@@ -233,7 +187,7 @@ namespace DevExpress.Xpf.Grid
     public partial class GridMenuEventArgs : System.Windows.RoutedEventArgs
     {
         public DevExpress.Xpf.Grid.GridMenuInfo MenuInfo { get; set; }
-        public DevExpress.Xpf.Grid.GridMenuItemCollection Customizations { get; } = new DevExpress.Xpf.Grid.GridMenuItemCollection();
+        public DevExpress.Xpf.Bars.BarManagerActionCollection Customizations { get; } = new DevExpress.Xpf.Bars.BarManagerActionCollection();
         public DevExpress.Xpf.Grid.GridMenuType MenuType { get; set; }
         public DevExpress.Xpf.Grid.GridMenuItemCollection Items { get; } = new DevExpress.Xpf.Grid.GridMenuItemCollection();
     }
@@ -296,11 +250,38 @@ namespace DevExpress.Xpf.Grid
 
     public partial class ColumnBase : DevExpress.Xpf.Grid.BaseColumn
     {
-        public System.Windows.DataTemplate DisplayTemplate { get; set; }
+        public System.Windows.Controls.ControlTemplate DisplayTemplate { get; set; }
         public System.Collections.ObjectModel.ObservableCollection<object> TotalSummaries { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
         public DevExpress.Data.UnboundColumnType UnboundType { get; set; }
         public string UnboundExpression { get; set; }
         public string FieldName { get; set; }
+        public bool AllowEditing { get; set; }
+        public double Width { get; set; }
+        public bool Visible { get; set; }
+        public bool ReadOnly { get; set; }
+        public event DevExpress.Xpf.Grid.GridCellValidationEventHandler Validate;
+        public System.Windows.DataTemplate HeaderTemplate { get; set; }
+        public bool ShowInColumnChooser { get; set; }
+        public int VisibleIndex { get; set; }
+        public bool AllowFocus { get; set; }
+        public System.Windows.DataTemplate CellTemplate { get; set; }
+        public object HeaderToolTip { get; set; }
+        public object FilterPopupMode { get; set; }
+        public bool TabStop { get; set; }
+        public object HorizontalHeaderContentAlignment { get; set; }
+        public bool AllowUnboundExpressionEditor { get; set; }
+        public string TotalSummaryText { get; set; }
+        public object WidthMode { get; set; }
+        public object HeaderCaption { get; set; }
+        public double MinWidth { get; set; }
+        public object SortOrder { get; set; }
+        public object View { get; set; }
+        public object Binding { get; set; }
+        public bool AllowMoving { get; set; }
+        public bool AutoFilterCondition { get; set; }
+        public System.Windows.DataTemplate EditTemplate { get; set; }
+        public bool AllowColumnFiltering { get; set; }
+        public object Fixed { get; set; }
     }
 
     public delegate void EditorEventHandler(object sender, DevExpress.Xpf.Grid.EditorEventArgs e);
@@ -318,7 +299,6 @@ namespace DevExpress.Xpf.Grid
 
     public partial class TreeListColumn : DevExpress.Xpf.Grid.ColumnBase
     {
-        public bool ReadOnly { get; set; }
     }
 
     public partial class BaseColumn : System.Windows.FrameworkContentElement
@@ -333,10 +313,6 @@ namespace DevExpress.Xpf.Grid
 
     public partial class GridViewBase : DevExpress.Xpf.Grid.DataViewBase
     {
-        public DevExpress.Xpf.Grid.DataControlPopupMenu GridMenu { get; set; }
-        public System.Collections.Generic.IList<DevExpress.Xpf.Grid.GridColumn> VisibleColumns { get; set; }
-        public DevExpress.Xpf.Grid.GridControl Grid { get; set; }
-        public event DevExpress.Xpf.Grid.CellValueChangedEventHandler CellValueChanged;
     }
 
     public delegate void FocusedRowChangedEventHandler(object sender, DevExpress.Xpf.Grid.FocusedRowChangedEventArgs e);
@@ -362,10 +338,29 @@ namespace DevExpress.Xpf.Grid
         public int FocusedRowHandle { get; set; }
         public void ShowEditor() { }
         public DevExpress.Xpf.Grid.GridControl DataControl { get; set; }
-        public bool CommitEditing() { return default(bool); }
+        public bool CommitEditing(params object[] args) { return default(bool); }
         public static bool DisableOptimizedModeVerification { get; set; }
         public DevExpress.Xpf.Grid.ShowFilterPanelMode ShowFilterPanelMode { get; set; }
         public static readonly System.Windows.RoutedEvent UnboundExpressionEditorCreatedEvent = null;
+        public bool AllowEditing { get; set; }
+        public bool ShowGroupPanel { get; set; }
+        public object VisibleColumns { get; set; }
+        public event DevExpress.Xpf.Grid.CellValueChangedEventHandler CellValueChanged;
+        public object Grid { get; set; }
+        public void MoveLastRow() { }
+        public void CloseEditor() { }
+        public object FocusedRowData { get; set; }
+        public void DeleteRow(params object[] args) { }
+        public bool ShowTotalSummary { get; set; }
+        public object FocusedRow { get; set; }
+        public void MoveFirstRow() { }
+        public object ActiveEditor { get; set; }
+        public object GridMenu { get; set; }
+        public void MoveNextRow() { }
+        public System.Windows.Style NavigationStyle { get; set; }
+        public void PostEditor() { }
+        public object FocusedColumn { get; set; }
+        public void ValidateEditor() { }
     }
 
     public partial class CustomColumnDisplayTextEventArgs : DevExpress.Xpf.Grid.RowEventArgs
@@ -377,12 +372,6 @@ namespace DevExpress.Xpf.Grid
     public delegate void GridCellValidationEventHandler(object sender, DevExpress.Xpf.Grid.GridCellValidationEventArgs e);
 
     public enum AutoGenerateColumnsMode { None, RemoveOld, AddNew }
-
-    public partial class GridColumnWidth
-    {
-        public GridColumnWidth() { }
-        public GridColumnWidth(double value) { }
-    }
 
     public enum FixedStyle { Left }
 
@@ -453,7 +442,7 @@ namespace DevExpress.Xpf.Grid
 
     public static partial class DefaultColumnMenuItemNames
     {
-        public static object ColumnChooser { get; set; }
+        public static string ColumnChooser { get; set; }
     }
 
     public partial class GridTotalSummaryData
@@ -485,7 +474,7 @@ namespace DevExpress.Xpf.Grid
 
     public partial class DefaultColumnMenuItemNamesBase
     {
-        public static object ColumnChooser { get; set; }
+        public static string ColumnChooser { get; set; }
     }
 
     public partial class ItemsSourceChangedEventArgs : System.Windows.RoutedEventArgs
@@ -532,7 +521,7 @@ namespace DevExpress.Xpf.Grid
     {
     }
 
-    public partial class EditGridCellData
+    public partial class EditGridCellData : DevExpress.Xpf.Grid.GridCellData
     {
     }
 
@@ -548,23 +537,30 @@ namespace DevExpress.Xpf.Grid
     {
     }
 
-    public enum GridColumnWidthMode { SetByEditSettings }
+    public enum GridColumnWidthMode { None }
 
     public enum MultiSelectMode { Multiple, MultipleRow, None, Row }
 
-    public enum ExceptionMode { None }
+    public enum ExceptionMode { NoAction }
 
     public partial class TreeListNode
+    {
+    }
+
+    public partial class GridColumnHeader : System.Windows.Controls.ContentControl
+    {
+    }
+
+    public partial class LightweightCellEditor : System.Windows.Controls.Control
     {
     }
 }
 
 namespace DevExpress.Xpf.Grid.ConditionalFormatting
 {
-    public partial class Format
+    public partial class Format : DevExpress.Xpf.Core.ConditionalFormatting.Format
     {
         public System.Windows.FontWeight FontWeight { get; set; }
-        public System.Windows.Media.Brush Foreground { get; set; }
     }
 }
 
@@ -578,7 +574,7 @@ namespace DevExpress.Xpf.Grid.DragDrop
 
 namespace DevExpress.Xpf.Grid.LookUp
 {
-    public partial class LookUpEdit : DevExpress.Xpf.Editors.LookUpEdit
+    public partial class LookUpEdit : DevExpress.Xpf.Editors.LookUpEditBase
     {
         public event System.Windows.RoutedEventHandler PopupOpened;
         public DevExpress.Xpf.Grid.GridControl GetGridControl() { return default(DevExpress.Xpf.Grid.GridControl); }

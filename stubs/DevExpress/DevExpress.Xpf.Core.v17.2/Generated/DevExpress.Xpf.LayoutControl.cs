@@ -7,7 +7,7 @@ namespace DevExpress.Xpf.LayoutControl
     public partial class LayoutItem : System.Windows.Controls.Control
     {
         public object Label { get; set; }
-        public System.Windows.UIElement Content { get; set; }
+        public object Content { get; set; }
         public System.Windows.DataTemplate LabelTemplate { get; set; }
         public static readonly System.Windows.DependencyProperty LabelProperty = null;
         public DevExpress.Xpf.LayoutControl.LayoutItemLabelPosition LabelPosition { get; set; }
@@ -36,7 +36,6 @@ namespace DevExpress.Xpf.LayoutControl
     {
         public static readonly System.Windows.DependencyProperty AllowVerticalSizingProperty = null;
         public System.Windows.Style ItemStyle { get; set; }
-        public static void SetAllowVerticalSizing(System.Windows.UIElement element, bool value) { }
         public static readonly System.Windows.DependencyProperty HeaderProperty = null;
         public static readonly System.Windows.DependencyProperty PaddingProperty = null;
         public static readonly System.Windows.DependencyProperty ItemLabelsAlignmentProperty = null;

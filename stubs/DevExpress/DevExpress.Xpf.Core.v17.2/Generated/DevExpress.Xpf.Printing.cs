@@ -32,12 +32,12 @@ namespace DevExpress.Xpf.Printing
 
     public partial class ReportServicePreviewModel
     {
-        public System.Collections.Generic.IDictionary<string, object> Parameters { get; set; }
+        public DevExpress.DocumentServices.ServiceModel.IParameterContainer Parameters { get; set; }
         public void CreateDocument() { }
         public string ReportName { get; set; }
         public DevExpress.DocumentServices.ServiceModel.Client.IReportServiceClientFactory ServiceClientFactory { get; set; }
         public bool AutoShowParametersPanel { get; set; }
-        public double ProgressValue { get; set; }
+        public int ProgressValue { get; set; }
         public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
         public void Clear() { }
     }
@@ -61,7 +61,7 @@ namespace DevExpress.Xpf.Printing
     {
     }
 
-    public interface IDocumentPreviewModel
+    public partial interface IDocumentPreviewModel
     {
     }
 
@@ -69,7 +69,7 @@ namespace DevExpress.Xpf.Printing
     {
     }
 
-    public interface IPrintableControl
+    public partial interface IPrintableControl
     {
     }
 }

@@ -14,7 +14,7 @@ namespace DevExpress.Xpf.Ribbon
     {
         public object ControlPane { get; set; }
         public object Content { get; set; }
-        public void OnIsSelectedChanged(System.Windows.DependencyPropertyChangedEventArgs e) { }
+        public virtual void OnIsSelectedChanged(bool oldValue) { }
     }
 
     [System.Windows.Markup.ContentProperty("Items")]
@@ -57,7 +57,7 @@ namespace DevExpress.Xpf.Ribbon
     public partial class BackstageViewControl : System.Windows.Controls.Control
     {
         public void Close() { }
-        public void OnSelectedTabChanged(params object[] args) { }
+        public virtual void OnSelectedTabChanged(DevExpress.Xpf.Ribbon.BackstageTabItem oldValue) { }
         public System.Collections.ObjectModel.ObservableCollection<object> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 

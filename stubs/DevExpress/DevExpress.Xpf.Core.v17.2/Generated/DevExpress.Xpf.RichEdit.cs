@@ -16,7 +16,7 @@ namespace DevExpress.Xpf.RichEdit
         public void SaveDocument(params object[] args) { }
         public DevExpress.XtraRichEdit.API.Native.MailMergeOptions CreateMailMergeOptions() { return default(DevExpress.XtraRichEdit.API.Native.MailMergeOptions); }
         public void MailMerge(params object[] args) { }
-        public T GetService<T>() { return default(T); }
+        public object GetService(System.Type serviceType) { return default(object); }
         public bool ReadOnly { get; set; }
         public DevExpress.XtraRichEdit.API.Native.Document Document { get; set; }
     }

@@ -17,6 +17,13 @@ namespace DevExpress.Xpf.Spreadsheet
     }
 }
 
+namespace DevExpress.Xpf.Spreadsheet.Internal
+{
+    public partial class SpreadsheetTabSelector : System.Windows.Controls.Control
+    {
+    }
+}
+
 namespace DevExpress.Xpf.Spreadsheet.UI
 {
     public partial class InsertDefinedNamesBarSubItem : System.Windows.FrameworkContentElement

@@ -3,7 +3,7 @@
 
 namespace DevExpress.XtraReports
 {
-    public interface IReport
+    public partial interface IReport
     {
         void CreateDocument(params object[] args);
     }
@@ -13,41 +13,41 @@ namespace DevExpress.XtraReports.UI
 {
     public partial class DetailBand : DevExpress.XtraReports.UI.Band
     {
-        public object HeightF { get; set; }
-        public object Controls { get; set; }
-        public object TextAlignment { get; set; }
+        public float HeightF { get; set; }
+        public System.Collections.ObjectModel.ObservableCollection<object> Controls { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
+        public DevExpress.XtraPrinting.TextAlignment TextAlignment { get; set; }
         public string Name { get; set; }
-        public System.Windows.Thickness Padding { get; set; }
+        public DevExpress.XtraPrinting.PaddingInfo Padding { get; set; }
     }
 
     public partial class XRLabel : DevExpress.XtraReports.UI.XRControl
     {
         public string Text { get; set; }
-        public object LocationFloat { get; set; }
+        public DevExpress.Utils.PointFloat LocationFloat { get; set; }
         public string Name { get; set; }
-        public System.Windows.Thickness Padding { get; set; }
-        public object SizeF { get; set; }
+        public DevExpress.XtraPrinting.PaddingInfo Padding { get; set; }
+        public System.Drawing.SizeF SizeF { get; set; }
     }
 
     public partial class BottomMarginBand : DevExpress.XtraReports.UI.Band
     {
-        public object TextAlignment { get; set; }
+        public DevExpress.XtraPrinting.TextAlignment TextAlignment { get; set; }
         public string Name { get; set; }
-        public System.Windows.Thickness Padding { get; set; }
-        public object HeightF { get; set; }
+        public DevExpress.XtraPrinting.PaddingInfo Padding { get; set; }
+        public float HeightF { get; set; }
     }
 
     public partial class TopMarginBand : DevExpress.XtraReports.UI.Band
     {
-        public object TextAlignment { get; set; }
-        public System.Windows.Thickness Padding { get; set; }
+        public DevExpress.XtraPrinting.TextAlignment TextAlignment { get; set; }
+        public DevExpress.XtraPrinting.PaddingInfo Padding { get; set; }
         public string Name { get; set; }
-        public object HeightF { get; set; }
+        public float HeightF { get; set; }
     }
 
     public partial class XtraReport : System.ComponentModel.Component
     {
-        public void Dispose(bool disposing) { }
+        public virtual void Dispose(bool disposing) { }
     }
 
     public partial class Band : DevExpress.XtraReports.UI.XRControl

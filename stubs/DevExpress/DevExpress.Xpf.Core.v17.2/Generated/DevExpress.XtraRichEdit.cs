@@ -29,18 +29,19 @@ namespace DevExpress.XtraRichEdit
     {
         public object DataSource { get; set; }
         public bool ViewMergedData { get; set; }
+        public int ActiveRecord { get; set; }
     }
 
     public partial class RichEditControlOptionsBase
     {
-        public DevExpress.XtraRichEdit.RichEditMailMergeOptionsBase MailMerge { get; set; }
+        public DevExpress.XtraRichEdit.RichEditMailMergeOptions MailMerge { get; set; }
     }
 
     public partial class MergeFieldName
     {
     }
 
-    public interface IRichEditDocumentServer
+    public partial interface IRichEditDocumentServer
     {
     }
 

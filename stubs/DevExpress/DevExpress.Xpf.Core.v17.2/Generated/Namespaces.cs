@@ -20,6 +20,7 @@ namespace DevExpress.Data.TreeList { internal static class NamespaceMarker { } }
 namespace DevExpress.Data.Utils { internal static class NamespaceMarker { } }
 namespace DevExpress.Data.Utils.ServiceModel { internal static class NamespaceMarker { } }
 namespace DevExpress.DataProcessing { internal static class NamespaceMarker { } }
+namespace DevExpress.DocumentServices.ServiceModel.Core { internal static class NamespaceMarker { } }
 namespace DevExpress.DocumentServices.ServiceModel.DataContracts { internal static class NamespaceMarker { } }
 namespace DevExpress.DocumentView { internal static class NamespaceMarker { } }
 namespace DevExpress.Export { internal static class NamespaceMarker { } }
@@ -152,7 +153,6 @@ namespace DevExpress.Xpf.Reporting { internal static class NamespaceMarker { } }
 namespace DevExpress.Xpf.Reports.UserDesigner { internal static class NamespaceMarker { } }
 namespace DevExpress.Xpf.Ribbon.Customization { internal static class NamespaceMarker { } }
 namespace DevExpress.Xpf.RichEdit.Export { internal static class NamespaceMarker { } }
-namespace DevExpress.Xpf.Spreadsheet.Internal { internal static class NamespaceMarker { } }
 namespace DevExpress.Xpf.TreeListControlGroup { internal static class NamespaceMarker { } }
 namespace DevExpress.Xpf.WindowsUI.Internal { internal static class NamespaceMarker { } }
 namespace DevExpress.XtraCharts { internal static class NamespaceMarker { } }
