@@ -18,6 +18,7 @@ namespace Xceed.Wpf.Toolkit
         public bool IsModal { get; set; }
         public WindowState WindowState { get; set; }
         public WindowStartupLocation WindowStartupLocation { get; set; }
+        public event System.EventHandler Closed;
         public void Show() { }
         public void Close() { }
     }

@@ -11,10 +11,6 @@ namespace DevExpress.DocumentServices.ServiceModel.Client
     {
     }
 
-    public partial class ReportServiceClient
-    {
-    }
-
     public partial interface IReportServiceClient
     {
     }

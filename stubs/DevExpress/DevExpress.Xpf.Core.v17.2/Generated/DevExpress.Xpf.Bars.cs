@@ -70,13 +70,14 @@ namespace DevExpress.Xpf.Bars
         public bool IsVisible { get; set; }
     }
 
-    [System.Windows.Markup.ContentProperty("Items")]
+    [System.Windows.Markup.ContentProperty("Child")]
     public partial class BarManager : System.Windows.Controls.Control
     {
         public DevExpress.Xpf.Bars.BarItemCollection Items { get; } = new DevExpress.Xpf.Bars.BarItemCollection();
         public object BarsSource { get; set; }
         public DevExpress.Xpf.Bars.BarCollection Bars { get; } = new DevExpress.Xpf.Bars.BarCollection();
         public object CreateStandardLayout { get; set; }
+        public System.Windows.UIElement Child { get; set; }
     }
 
     public partial class BarEditItem : DevExpress.Xpf.Bars.BarItem

@@ -144,7 +144,6 @@ namespace DevExpress.Xpf.Charts
 
     public partial class Pie3DModel
     {
-        public static object GetPredefinedKinds() { return default(object); }
     }
 
     public partial class PentagonPie3DModel : DevExpress.Xpf.Charts.Pie3DModel

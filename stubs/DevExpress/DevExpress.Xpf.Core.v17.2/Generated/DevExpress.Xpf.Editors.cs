@@ -62,12 +62,10 @@ namespace DevExpress.Xpf.Editors
         public void UnselectAllItems() { }
         public bool ShowEditorButtons { get; set; }
         public void CancelPopup(params object[] args) { }
-        public string SelectedText { get; set; }
         public event System.Windows.Controls.SelectionChangedEventHandler PopupContentSelectionChanged;
         public event System.EventHandler<DevExpress.Xpf.Editors.EditValueChangingEventArgs> EditValueChanging;
         public object GetDisplayValue(object editValue) { return default(object); }
         public bool AutoComplete { get; set; }
-        public string EditText { get; set; }
         public static readonly System.Windows.DependencyProperty IncrementalFilteringProperty = null;
         public static readonly System.Windows.DependencyProperty PopupMaxWidthProperty = null;
         public DevExpress.Xpf.Editors.EditorPlacement NullValueButtonPlacement { get; set; }
@@ -352,8 +350,6 @@ namespace DevExpress.Xpf.Editors
     {
     }
 
-    public enum EditSettingsHorizontalAlignment { Center, Left, Right }
-
     public partial class BaseEditStyleSettings : System.Windows.FrameworkContentElement
     {
     }
@@ -433,7 +429,6 @@ namespace DevExpress.Xpf.Editors.Settings
         public bool MaskUseAsDisplayFormat { get; set; }
         public string DisplayFormat { get; set; }
         public int MaxLength { get; set; }
-        public DevExpress.Xpf.Editors.EditSettingsHorizontalAlignment HorizontalContentAlignment { get; set; }
         public System.Globalization.CultureInfo MaskCulture { get; set; }
         public bool AllowNullInput { get; set; }
         public DevExpress.Xpf.Editors.AutoCompleteType MaskAutoComplete { get; set; }

@@ -255,8 +255,10 @@ namespace DevExpress.Xpf.Grid
         public DevExpress.Data.UnboundColumnType UnboundType { get; set; }
         public string UnboundExpression { get; set; }
         public string FieldName { get; set; }
-        public bool AllowEditing { get; set; }
-        public double Width { get; set; }
+        public DevExpress.XtraGrid.ColumnSortMode SortMode { get; set; }
+        public System.Windows.Style CellStyle { get; set; }
+        public DevExpress.Utils.DefaultBoolean AllowEditing { get; set; }
+        public DevExpress.Xpf.Grid.GridColumnWidth Width { get; set; }
         public bool Visible { get; set; }
         public bool ReadOnly { get; set; }
         public event DevExpress.Xpf.Grid.GridCellValidationEventHandler Validate;
@@ -266,22 +268,22 @@ namespace DevExpress.Xpf.Grid
         public bool AllowFocus { get; set; }
         public System.Windows.DataTemplate CellTemplate { get; set; }
         public object HeaderToolTip { get; set; }
-        public object FilterPopupMode { get; set; }
+        public DevExpress.Xpf.Grid.FilterPopupMode FilterPopupMode { get; set; }
         public bool TabStop { get; set; }
-        public object HorizontalHeaderContentAlignment { get; set; }
+        public System.Windows.HorizontalAlignment HorizontalHeaderContentAlignment { get; set; }
         public bool AllowUnboundExpressionEditor { get; set; }
         public string TotalSummaryText { get; set; }
-        public object WidthMode { get; set; }
+        public DevExpress.Xpf.Grid.GridColumnWidthMode WidthMode { get; set; }
         public object HeaderCaption { get; set; }
         public double MinWidth { get; set; }
-        public object SortOrder { get; set; }
-        public object View { get; set; }
-        public object Binding { get; set; }
-        public bool AllowMoving { get; set; }
-        public bool AutoFilterCondition { get; set; }
+        public DevExpress.Data.ColumnSortOrder SortOrder { get; set; }
+        public DevExpress.Xpf.Grid.DataViewBase View { get; set; }
+        public System.Windows.Data.BindingBase Binding { get; set; }
+        public DevExpress.Utils.DefaultBoolean AllowMoving { get; set; }
+        public DevExpress.Xpf.Grid.AutoFilterCondition AutoFilterCondition { get; set; }
         public System.Windows.DataTemplate EditTemplate { get; set; }
-        public bool AllowColumnFiltering { get; set; }
-        public object Fixed { get; set; }
+        public DevExpress.Utils.DefaultBoolean AllowColumnFiltering { get; set; }
+        public DevExpress.Xpf.Grid.FixedStyle Fixed { get; set; }
     }
 
     public delegate void EditorEventHandler(object sender, DevExpress.Xpf.Grid.EditorEventArgs e);
@@ -342,24 +344,25 @@ namespace DevExpress.Xpf.Grid
         public static bool DisableOptimizedModeVerification { get; set; }
         public DevExpress.Xpf.Grid.ShowFilterPanelMode ShowFilterPanelMode { get; set; }
         public static readonly System.Windows.RoutedEvent UnboundExpressionEditorCreatedEvent = null;
+        public object ColumnChooserState { get; set; }
         public bool AllowEditing { get; set; }
         public bool ShowGroupPanel { get; set; }
-        public object VisibleColumns { get; set; }
+        public System.Collections.Generic.IList<DevExpress.Xpf.Grid.GridColumn> VisibleColumns { get; set; }
         public event DevExpress.Xpf.Grid.CellValueChangedEventHandler CellValueChanged;
-        public object Grid { get; set; }
+        public DevExpress.Xpf.Grid.GridControl Grid { get; set; }
         public void MoveLastRow() { }
         public void CloseEditor() { }
-        public object FocusedRowData { get; set; }
-        public void DeleteRow(params object[] args) { }
+        public DevExpress.Xpf.Grid.RowData FocusedRowData { get; set; }
+        public void DeleteRow(int rowHandle) { }
         public bool ShowTotalSummary { get; set; }
         public object FocusedRow { get; set; }
         public void MoveFirstRow() { }
-        public object ActiveEditor { get; set; }
-        public object GridMenu { get; set; }
+        public DevExpress.Xpf.Editors.BaseEdit ActiveEditor { get; set; }
+        public DevExpress.Xpf.Grid.DataControlPopupMenu GridMenu { get; set; }
         public void MoveNextRow() { }
-        public System.Windows.Style NavigationStyle { get; set; }
+        public DevExpress.Xpf.Grid.GridViewNavigationStyle NavigationStyle { get; set; }
         public void PostEditor() { }
-        public object FocusedColumn { get; set; }
+        public DevExpress.Xpf.Grid.GridColumn FocusedColumn { get; set; }
         public void ValidateEditor() { }
     }
 
@@ -537,7 +540,7 @@ namespace DevExpress.Xpf.Grid
     {
     }
 
-    public enum GridColumnWidthMode { None }
+    public enum GridColumnWidthMode { SetByEditSettings }
 
     public enum MultiSelectMode { Multiple, MultipleRow, None, Row }
 

@@ -39,7 +39,6 @@ namespace DevExpress.Xpf.Ribbon
     public partial class RibbonPageCategory : DevExpress.Xpf.Ribbon.RibbonPageCategoryBase
     {
         public object Caption { get; set; }
-        public DevExpress.Xpf.Ribbon.RibbonPageCollection Pages { get; } = new DevExpress.Xpf.Ribbon.RibbonPageCollection();
     }
 
     [System.Windows.Markup.ContentProperty("Categories")]
@@ -88,6 +87,7 @@ namespace DevExpress.Xpf.Ribbon
     public partial class RibbonPageCategoryBase : System.Windows.FrameworkContentElement
     {
         public static readonly System.Windows.DependencyProperty ColorProperty = null;
+        public DevExpress.Xpf.Ribbon.RibbonPageCollection Pages { get; } = new DevExpress.Xpf.Ribbon.RibbonPageCollection();
     }
 
     public delegate void RibbonPropertyChangedEventHandler(object sender, DevExpress.Xpf.Ribbon.RibbonPropertyChangedEventArgs e);

@@ -123,11 +123,15 @@ namespace DevExpress.Xpf.Grid
 
 namespace DevExpress.Xpf.Editors
 {
+    public partial class TextEditBase
+    {
+        public bool AllowSpinOnMouseWheel { get; set; }
+    }
+
     public partial class TextEdit
     {
         protected EditStrategyBase EditStrategy { get { return null; } }
         protected virtual EditStrategyBase CreateEditStrategy() { return null; }
-        public bool AllowSpinOnMouseWheel { get; set; }
         public int SelectionStart { get; set; }
         public int SelectionLength { get; set; }
     }
@@ -349,7 +353,7 @@ namespace DevExpress.Data
 
 namespace DevExpress.DocumentServices.ServiceModel
 {
-    public interface IClientParameter
+    public partial interface IClientParameter
     {
         object Value { get; set; }
     }
