@@ -1,0 +1,46 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ActualSettlementReportParam
+    {
+        [DataMember]
+        public string DTRANDATE { get; set; }
+
+        [DataMember]
+        public string NTEMPDEPOSITEEXCHANGE { get; set; }
+
+        [DataMember]
+        public string NTEMPDEPOSITEFUND { get; set; }
+
+        [DataMember]
+        public string DMARKETDATE { get; set; }
+
+        [DataMember]
+        public string NTOTAL1 { get; set; }
+
+        [DataMember]
+        public string NDEPOSITEEXCHANGE { get; set; }
+
+        [DataMember]
+        public string NDEPOSITEFUND { get; set; }
+
+        [DataMember]
+        public string NBENVALUE { get; set; }
+
+        [DataMember]
+        public string NCLRCLIENTBANKBAL { get; set; }
+
+        [DataMember]
+        public string NTOTAL2 { get; set; }
+
+        [DataMember]
+        public string NTOTALCREDITOR { get; set; }
+
+        [DataMember]
+        public string NCLRSETTLEBANKBAL { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BankGuarantee
+    {
+        [DataMember]
+        public string NBANKGUARANTEE { get; set; }
+
+        [DataMember]
+        public string NFDRVALUE { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+    }
+}

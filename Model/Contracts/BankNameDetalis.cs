@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BankNameDetalis
+    {
+        [DataMember]
+        public string BankCode { get; set; }
+
+        [DataMember]
+        public string BankName { get; set; }
+    }
+}

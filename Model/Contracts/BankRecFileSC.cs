@@ -1,0 +1,58 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BankRecFileSC
+    {
+        [DataMember]
+        public string tcMissingtransfercode { get; set; }
+
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string tnMissingtransfer { get; set; }
+
+        [DataMember]
+        public string CSERIESCODE { get; set; }
+
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public string NIGNORETHIRDPARTY { get; set; }
+
+        [DataMember]
+        public string lcMainFileName { get; set; }
+
+        [DataMember]
+        public string tcBranchCode { get; set; }
+
+        [DataMember]
+        public string tcReverseline1 { get; set; }
+
+        [DataMember]
+        public string tcReverseline2 { get; set; }
+
+        [DataMember]
+        public string tcReverseline3 { get; set; }
+
+        [DataMember]
+        public string tcReverseline4 { get; set; }
+
+        [DataMember]
+        public string tnAccountnumberpluscode { get; set; }
+
+        [DataMember]
+        public string tnPurpose { get; set; }
+
+        [DataMember]
+        public string tnUsebackofficecode { get; set; }
+
+        [DataMember]
+        public string tnUsebanknarration { get; set; }
+    }
+}

@@ -1,0 +1,124 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BenCharParam
+    {
+        [DataMember]
+        public string tcBroksetoffacc { get; set; }
+
+        [DataMember]
+        public string tcDematfilter { get; set; }
+
+        [DataMember]
+        public string tcExchcode { get; set; }
+
+        [DataMember]
+        public string tcFileGenerate { get; set; }
+
+        [DataMember]
+        public string tcNarrationline1 { get; set; }
+
+        [DataMember]
+        public string tcNarrationline2 { get; set; }
+
+        [DataMember]
+        public string tcNarrationline3 { get; set; }
+
+        [DataMember]
+        public string tcNarrationline4 { get; set; }
+
+        [DataMember]
+        public string tcOffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcSeriescode { get; set; }
+
+        [DataMember]
+        public string tcSeriestag { get; set; }
+
+        [DataMember]
+        public string tcSpecialbooktypecode { get; set; }
+
+        [DataMember]
+        public string tcSpecialjv { get; set; }
+
+        [DataMember]
+        public string tdEnddate { get; set; }
+
+        [DataMember]
+        public string tdJournaldate { get; set; }
+
+        [DataMember]
+        public string tdMarketdate { get; set; }
+
+        [DataMember]
+        public string tdStartdate { get; set; }
+
+        [DataMember]
+        public string tnActiveclients { get; set; }
+
+        [DataMember]
+        public string tnBentopoolcharge { get; set; }
+
+        [DataMember]
+        public string tnBothside { get; set; }
+
+        [DataMember]
+        public string tnExcludePOA { get; set; }
+
+        [DataMember]
+        public string tnInpercentage { get; set; }
+
+        [DataMember]
+        public string tnIntercharge { get; set; }
+
+        [DataMember]
+        public string tnOffmarket { get; set; }
+
+        [DataMember]
+        public string tnPerscriponlyonce { get; set; }
+
+        [DataMember]
+        public string tnSpecialvallan { get; set; }
+
+        [DataMember]
+        public string tcCgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcExchangeFilter { get; set; }
+
+        [DataMember]
+        public string tcIgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcRakshaksqlpassword { get; set; }
+
+        [DataMember]
+        public string tcRakshaksqlsource { get; set; }
+
+        [DataMember]
+        public string tcRakshaksqluser { get; set; }
+
+        [DataMember]
+        public string tcServicestate { get; set; }
+
+        [DataMember]
+        public string tcSgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcUgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tnApplygst { get; set; }
+
+        [DataMember]
+        public string tnChargetype { get; set; }
+
+        [DataMember]
+        public string tnPickupMastersetting { get; set; }
+    }
+}

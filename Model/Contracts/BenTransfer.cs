@@ -1,0 +1,31 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BenTransfer
+    {
+        [DataMember]
+        public string QUANTITY { get; set; }
+
+        [DataMember]
+        public string NMARKETRATE { get; set; }
+
+        [DataMember]
+        public string NSTOCKPICKUP { get; set; }
+
+        [DataMember]
+        public string NVALFACTOR { get; set; }
+
+        [DataMember]
+        public string CISINCODE { get; set; }
+
+        [DataMember]
+        public string CLIENTOCODE { get; set; }
+
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
+    }
+}

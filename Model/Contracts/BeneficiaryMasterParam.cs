@@ -1,0 +1,46 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BeneficiaryMasterParam
+    {
+        [DataMember]
+        public string icbendpcode { get; set; }
+
+        [DataMember]
+        public string icbendpid { get; set; }
+
+        [DataMember]
+        public string icdescription { get; set; }
+
+        [DataMember]
+        public string icfinancialyear { get; set; }
+
+        [DataMember]
+        public string icfirmnumber { get; set; }
+
+        [DataMember]
+        public string icmarginaccount { get; set; }
+
+        [DataMember]
+        public string icmarginexchangecode { get; set; }
+
+        [DataMember]
+        public string icsegment { get; set; }
+
+        [DataMember]
+        public string incmaccount { get; set; }
+
+        [DataMember]
+        public string innbfcapprovedscrips { get; set; }
+
+        [DataMember]
+        public string inproductcode { get; set; }
+
+        [DataMember]
+        public string inpledgeaccount { get; set; }
+    }
+}

@@ -1,0 +1,37 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BentoBendetails
+    {
+        [DataMember]
+        public string NSTKPICKUP { get; set; }
+
+        [DataMember]
+        public string NMISMATCHQTY { get; set; }
+
+        [DataMember]
+        public string CBENDPCODE { get; set; }
+
+        [DataMember]
+        public string CBENDPID { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string CPOACLIENTDPID { get; set; }
+
+        [DataMember]
+        public string CSCRIPCODE { get; set; }
+
+        [DataMember]
+        public string NSTKAVAILABLE { get; set; }
+
+        [DataMember]
+        public string Indexvalue { get; set; }
+    }
+}

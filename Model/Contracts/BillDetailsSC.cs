@@ -1,0 +1,37 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BillDetailsSC
+    {
+        [DataMember]
+        public string IsReadOnly { get; set; }
+
+        [DataMember]
+        public string CPoacategorycode { get; set; }
+
+        [DataMember]
+        public string Cbilldelivery { get; set; }
+
+        [DataMember]
+        public string Csharesdelivery { get; set; }
+
+        [DataMember]
+        public string CFileName { get; set; }
+
+        [DataMember]
+        public string Dauthorizationdate { get; set; }
+
+        [DataMember]
+        public string cMobileFamilyrelan { get; set; }
+
+        [DataMember]
+        public string Ccashmarginac { get; set; }
+
+        [DataMember]
+        public string Ccontractdelivery { get; set; }
+    }
+}

@@ -1,0 +1,31 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BonusallocationSC
+    {
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
+
+        [DataMember]
+        public string CSCRIPCODE { get; set; }
+
+        [DataMember]
+        public string CBOOKTYPECODE { get; set; }
+
+        [DataMember]
+        public string CISINCODE { get; set; }
+
+        [DataMember]
+        public string NENDRATIO { get; set; }
+
+        [DataMember]
+        public string NSTARTRATIO { get; set; }
+
+        [DataMember]
+        public string NValuationper { get; set; }
+    }
+}

@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BranchCTCLimitParam
+    {
+        [DataMember]
+        public string icbranchcode { get; set; }
+
+        [DataMember]
+        public string icfinancialyear { get; set; }
+
+        [DataMember]
+        public string icfirmnumber { get; set; }
+
+        [DataMember]
+        public string increditupto { get; set; }
+
+        [DataMember]
+        public string incrnetavailablemargin { get; set; }
+
+        [DataMember]
+        public string indebitupto { get; set; }
+
+        [DataMember]
+        public string indrnetavailablemargin { get; set; }
+
+        [DataMember]
+        public string inproductcode { get; set; }
+    }
+}

@@ -1,0 +1,31 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class BrokTallyEntity
+    {
+        [DataMember]
+        public string ExchangeName { get; set; }
+
+        [DataMember]
+        public string Settlement { get; set; }
+
+        [DataMember]
+        public string BookType { get; set; }
+
+        [DataMember]
+        public string BookTypeCode { get; set; }
+
+        [DataMember]
+        public string CrAmt { get; set; }
+
+        [DataMember]
+        public string DrAmt { get; set; }
+
+        [DataMember]
+        public string SortOrder { get; set; }
+    }
+}

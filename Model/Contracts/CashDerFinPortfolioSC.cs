@@ -1,0 +1,31 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class CashDerFinPortfolioSC
+    {
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string BRCODE { get; set; }
+
+        [DataMember]
+        public string AcctName { get; set; }
+
+        [DataMember]
+        public string CSECTORNAME { get; set; }
+
+        [DataMember]
+        public string cScripname { get; set; }
+
+        [DataMember]
+        public string IsDashBoard { get; set; }
+
+        [DataMember]
+        public string OptOption { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class CashEquivalentBalance
+    {
+        [DataMember]
+        public string CommExch { get; set; }
+
+        [DataMember]
+        public string DTRANSDATE { get; set; }
+
+        [DataMember]
+        public string DTRANSACTIONDT { get; set; }
+    }
+}

@@ -1,0 +1,31 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ChequesDishonourSC
+    {
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
+
+        [DataMember]
+        public string CMOBILE { get; set; }
+
+        [DataMember]
+        public string CSMSMESSAGE { get; set; }
+
+        [DataMember]
+        public string DTRANSACTIONDATE { get; set; }
+
+        [DataMember]
+        public string _DVOUCHERDATE { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string CSENDSMS { get; set; }
+    }
+}

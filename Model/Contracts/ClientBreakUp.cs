@@ -1,0 +1,37 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ClientBreakUp
+    {
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string NVALUE { get; set; }
+
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
+
+        [DataMember]
+        public string NMARKETRATE { get; set; }
+
+        [DataMember]
+        public string NTODEL { get; set; }
+
+        [DataMember]
+        public string NVALFACTOR { get; set; }
+
+        [DataMember]
+        public string CISINCODE { get; set; }
+
+        [DataMember]
+        public string CSCRIPCODE { get; set; }
+
+        [DataMember]
+        public string NPLEDGEQTY { get; set; }
+    }
+}

@@ -1,0 +1,17 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public enum ClientCriteria
+    {
+        [EnumMember] Dealer,
+        [EnumMember] Family,
+        [EnumMember] Introducer,
+        [EnumMember] OOWNCODE,
+        [EnumMember] SubGroup,
+        [EnumMember] None
+    }
+}

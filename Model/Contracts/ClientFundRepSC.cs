@@ -1,0 +1,31 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ClientFundRepSC
+    {
+        [DataMember]
+        public string cExch { get; set; }
+
+        [DataMember]
+        public string dInstitutional { get; set; }
+
+        [DataMember]
+        public string dMarginFund { get; set; }
+
+        [DataMember]
+        public string dTotFund { get; set; }
+
+        [DataMember]
+        public string dTranDate { get; set; }
+
+        [DataMember]
+        public string cRowState { get; set; }
+
+        [DataMember]
+        public string dNormClients { get; set; }
+    }
+}

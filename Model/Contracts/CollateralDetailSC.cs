@@ -1,0 +1,79 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class CollateralDetailSC
+    {
+        [DataMember]
+        public string DeleteFlag { get; set; }
+
+        [DataMember]
+        public string DCOLRECDATE { get; set; }
+
+        [DataMember]
+        public string DEXPIRYDATE { get; set; }
+
+        [DataMember]
+        public string CSCRIPCODE { get; set; }
+
+        [DataMember]
+        public string NESTVALUE { get; set; }
+
+        [DataMember]
+        public string COOWNCODE { get; set; }
+
+        [DataMember]
+        public string DINSTDATE { get; set; }
+
+        [DataMember]
+        public string NQUANTITY { get; set; }
+
+        [DataMember]
+        public string NCOLLVALUE { get; set; }
+
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
+
+        [DataMember]
+        public string CCOLLATERALREMARKS { get; set; }
+
+        [DataMember]
+        public string CEGROUP { get; set; }
+
+        [DataMember]
+        public string CEXCHCODE { get; set; }
+
+        [DataMember]
+        public string CINSTRUMENTTYPE { get; set; }
+
+        [DataMember]
+        public string CISSUEBANK { get; set; }
+
+        [DataMember]
+        public string NCOLTYPE { get; set; }
+
+        [DataMember]
+        public string NHAIRCUT { get; set; }
+
+        [DataMember]
+        public string NINSTNUMBER { get; set; }
+
+        [DataMember]
+        public string NMARKETRATE { get; set; }
+
+        [DataMember]
+        public string NPRODUCTCODE { get; set; }
+
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public string CCASHEQUIVAL { get; set; }
+
+        [DataMember]
+        public string SUCSESSFLAG { get; set; }
+    }
+}

@@ -1,0 +1,94 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class DealerMasterParam
+    {
+        [DataMember]
+        public string icaddress1 { get; set; }
+
+        [DataMember]
+        public string icaddress2 { get; set; }
+
+        [DataMember]
+        public string icaddress3 { get; set; }
+
+        [DataMember]
+        public string icbrcode { get; set; }
+
+        [DataMember]
+        public string iccctclipaddress { get; set; }
+
+        [DataMember]
+        public string iccity { get; set; }
+
+        [DataMember]
+        public string iccountry { get; set; }
+
+        [DataMember]
+        public string icctclstring { get; set; }
+
+        [DataMember]
+        public string iccurfofrontcode { get; set; }
+
+        [DataMember]
+        public string icdealercode { get; set; }
+
+        [DataMember]
+        public string icdealername { get; set; }
+
+        [DataMember]
+        public string icemail { get; set; }
+
+        [DataMember]
+        public string icemailbcc { get; set; }
+
+        [DataMember]
+        public string icemailcc { get; set; }
+
+        [DataMember]
+        public string icfinancialyear { get; set; }
+
+        [DataMember]
+        public string icfirmnumber { get; set; }
+
+        [DataMember]
+        public string icfofrontcode { get; set; }
+
+        [DataMember]
+        public string icfrontcode { get; set; }
+
+        [DataMember]
+        public string icmobile { get; set; }
+
+        [DataMember]
+        public string icproductstring { get; set; }
+
+        [DataMember]
+        public string icstate { get; set; }
+
+        [DataMember]
+        public string icuseraction { get; set; }
+
+        [DataMember]
+        public string incategory { get; set; }
+
+        [DataMember]
+        public string indefault { get; set; }
+
+        [DataMember]
+        public string infsharepercent { get; set; }
+
+        [DataMember]
+        public string inmapping { get; set; }
+
+        [DataMember]
+        public string inpincode { get; set; }
+
+        [DataMember]
+        public string inssharepercent { get; set; }
+    }
+}

@@ -1,0 +1,40 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class DeliveryBrokerageParam
+    {
+        [DataMember]
+        public string icbrokcode { get; set; }
+
+        [DataMember]
+        public string icbrokdefault { get; set; }
+
+        [DataMember]
+        public string icbrokdetail { get; set; }
+
+        [DataMember]
+        public string icbrokname { get; set; }
+
+        [DataMember]
+        public string icdevice { get; set; }
+
+        [DataMember]
+        public string icfinancialyear { get; set; }
+
+        [DataMember]
+        public string icfirmnumber { get; set; }
+
+        [DataMember]
+        public string icuseraction { get; set; }
+
+        [DataMember]
+        public string inMaxOrderbrok { get; set; }
+
+        [DataMember]
+        public string incontractbrok { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class DepositHeadssc
+    {
+        [DataMember]
+        public string Deposithead { get; set; }
+
+        [DataMember]
+        public string Depositheadindex { get; set; }
+    }
+}

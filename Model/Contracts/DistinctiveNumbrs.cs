@@ -1,0 +1,43 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class DistinctiveNumbrs
+    {
+        [DataMember]
+        public string Qty { get; set; }
+
+        [DataMember]
+        public string StartDist { get; set; }
+
+        [DataMember]
+        public string TDdate { get; set; }
+
+        [DataMember]
+        public string EndDist { get; set; }
+
+        [DataMember]
+        public string Certificate { get; set; }
+
+        [DataMember]
+        public string Folio { get; set; }
+
+        [DataMember]
+        public string Holder1 { get; set; }
+
+        [DataMember]
+        public string Holder2 { get; set; }
+
+        [DataMember]
+        public string Holder3 { get; set; }
+
+        [DataMember]
+        public string IntroCode { get; set; }
+
+        [DataMember]
+        public string NRowhandle { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class EmailCount
+    {
+        [DataMember]
+        public string Count { get; set; }
+
+        [DataMember]
+        public string Status { get; set; }
+    }
+}

@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class EmailLogStatus
+    {
+        [DataMember]
+        public string CSENDSTATUS { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string ClientDetails { get; set; }
+
+        [DataMember]
+        public string ErrorDescription { get; set; }
+
+        [DataMember]
+        public string CFIRMNUMBER { get; set; }
+
+        [DataMember]
+        public string Status { get; set; }
+    }
+}

@@ -1,0 +1,12 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public enum Encryption
+    {
+        [EnumMember] EncryptionAlgorithm
+    }
+}

@@ -1,0 +1,40 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ExcelSettingsSC
+    {
+        [DataMember]
+        public string ColFSize { get; set; }
+
+        [DataMember]
+        public string ColFontFamily { get; set; }
+
+        [DataMember]
+        public string ColHeaderB { get; set; }
+
+        [DataMember]
+        public string ColHeaderF { get; set; }
+
+        [DataMember]
+        public string HeadFontFamily { get; set; }
+
+        [DataMember]
+        public string HeaderF { get; set; }
+
+        [DataMember]
+        public string HeaderFSize { get; set; }
+
+        [DataMember]
+        public string RowEvenB { get; set; }
+
+        [DataMember]
+        public string RowFSize { get; set; }
+
+        [DataMember]
+        public string RowOddB { get; set; }
+    }
+}

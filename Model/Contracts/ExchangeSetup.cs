@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ExchangeSetup
+    {
+        [DataMember]
+        public string CEXCHCODE { get; set; }
+
+        [DataMember]
+        public string CSEBIREGISTRATIONNUMBER { get; set; }
+
+        [DataMember]
+        public string nBatchNumber { get; set; }
+    }
+}

@@ -1,0 +1,52 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class FinancialStatementEntity
+    {
+        [DataMember]
+        public string Voucher { get; set; }
+
+        [DataMember]
+        public string ExchangeName { get; set; }
+
+        [DataMember]
+        public string BookType { get; set; }
+
+        [DataMember]
+        public string Settlement { get; set; }
+
+        [DataMember]
+        public string BookTypeCode { get; set; }
+
+        [DataMember]
+        public string ClientCode { get; set; }
+
+        [DataMember]
+        public string CrAmt { get; set; }
+
+        [DataMember]
+        public string DrAmt { get; set; }
+
+        [DataMember]
+        public string SpecialString { get; set; }
+
+        [DataMember]
+        public string BankReco { get; set; }
+
+        [DataMember]
+        public string FinalAmt { get; set; }
+
+        [DataMember]
+        public string TransactionDate { get; set; }
+
+        [DataMember]
+        public string EntryDate { get; set; }
+
+        [DataMember]
+        public string Product { get; set; }
+    }
+}

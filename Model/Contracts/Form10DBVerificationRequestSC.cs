@@ -1,0 +1,25 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class Form10DBVerificationRequestSC
+    {
+        [DataMember]
+        public string strFirmNumber { get; set; }
+
+        [DataMember]
+        public string dtEndDate { get; set; }
+
+        [DataMember]
+        public string dtStartDate { get; set; }
+
+        [DataMember]
+        public string intIgnoreFirmNumber { get; set; }
+
+        [DataMember]
+        public string strOptionName { get; set; }
+    }
+}

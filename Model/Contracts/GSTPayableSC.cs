@@ -1,0 +1,97 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GSTPayableSC
+    {
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string DTRANSACTIONDATE { get; set; }
+
+        [DataMember]
+        public string CADDRESS1 { get; set; }
+
+        [DataMember]
+        public string CADDRESS2 { get; set; }
+
+        [DataMember]
+        public string CADDRESS3 { get; set; }
+
+        [DataMember]
+        public string CCITY { get; set; }
+
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
+
+        [DataMember]
+        public string CCORRADDRESS1 { get; set; }
+
+        [DataMember]
+        public string CCORRADDRESS2 { get; set; }
+
+        [DataMember]
+        public string CCORRADDRESS3 { get; set; }
+
+        [DataMember]
+        public string CCORRCITY { get; set; }
+
+        [DataMember]
+        public string CCORRCOUNTRY { get; set; }
+
+        [DataMember]
+        public string CCORRSTATE { get; set; }
+
+        [DataMember]
+        public string CCOUNTRY { get; set; }
+
+        [DataMember]
+        public string CSTATE { get; set; }
+
+        [DataMember]
+        public string CSTDNO { get; set; }
+
+        [DataMember]
+        public string FAX { get; set; }
+
+        [DataMember]
+        public string MOBILE { get; set; }
+
+        [DataMember]
+        public string NCGSTDIFF { get; set; }
+
+        [DataMember]
+        public string NCORRPINCODE { get; set; }
+
+        [DataMember]
+        public string NIGSTDIFF { get; set; }
+
+        [DataMember]
+        public string NPINCODE { get; set; }
+
+        [DataMember]
+        public string NSGSTDIFF { get; set; }
+
+        [DataMember]
+        public string NUGSTDIFF { get; set; }
+
+        [DataMember]
+        public string PAGER { get; set; }
+
+        [DataMember]
+        public string REFERRED { get; set; }
+
+        [DataMember]
+        public string TEL1 { get; set; }
+
+        [DataMember]
+        public string TEL2 { get; set; }
+
+        [DataMember]
+        public string TEL3 { get; set; }
+    }
+}

@@ -1,0 +1,61 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetBenMaster
+    {
+        [DataMember]
+        public string CBENDPCODE { get; set; }
+
+        [DataMember]
+        public string CBENDPID { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string NCMACCOUNT { get; set; }
+
+        [DataMember]
+        public string CBENIDCode { get; set; }
+
+        [DataMember]
+        public string nexchangemargin { get; set; }
+
+        [DataMember]
+        public string CBENACCNO { get; set; }
+
+        [DataMember]
+        public string NPRODUCTCODE { get; set; }
+
+        [DataMember]
+        public string CDEPOSITORY { get; set; }
+
+        [DataMember]
+        public string CDESCRIPTION { get; set; }
+
+        [DataMember]
+        public string CFIRMNUMBER { get; set; }
+
+        [DataMember]
+        public string CMARGINACCOUNT { get; set; }
+
+        [DataMember]
+        public string CMARGINEXCHANGE { get; set; }
+
+        [DataMember]
+        public string CSEGMENT { get; set; }
+
+        [DataMember]
+        public string NMAXLINE { get; set; }
+
+        [DataMember]
+        public string NNBFCAPPROVEDSCRIPS { get; set; }
+
+        [DataMember]
+        public string NSTARTNO { get; set; }
+    }
+}

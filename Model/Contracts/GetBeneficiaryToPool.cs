@@ -1,0 +1,115 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetBeneficiaryToPool
+    {
+        [DataMember]
+        public string Criteria { get; set; }
+
+        [DataMember]
+        public string CDepository { get; set; }
+
+        [DataMember]
+        public string NReasonCode { get; set; }
+
+        [DataMember]
+        public string _CBOOKTYPECODE { get; set; }
+
+        [DataMember]
+        public string DPCode { get; set; }
+
+        [DataMember]
+        public string cSelectionCriteriaFinal { get; set; }
+
+        [DataMember]
+        public string DepositoryName { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string CBOOKTYPECODE { get; set; }
+
+        [DataMember]
+        public string UsedPages { get; set; }
+
+        [DataMember]
+        public string cCertSub { get; set; }
+
+        [DataMember]
+        public string cClientCategory { get; set; }
+
+        [DataMember]
+        public string cDpDesc { get; set; }
+
+        [DataMember]
+        public string cReason { get; set; }
+
+        [DataMember]
+        public string cSendOutputto { get; set; }
+
+        [DataMember]
+        public string cTransferTo { get; set; }
+
+        [DataMember]
+        public string lnDpCode { get; set; }
+
+        [DataMember]
+        public string CDSLBOOK { get; set; }
+
+        [DataMember]
+        public string DateSetting { get; set; }
+
+        [DataMember]
+        public string EXCHCODE { get; set; }
+
+        [DataMember]
+        public string NSTKPICKUP { get; set; }
+
+        [DataMember]
+        public string StartSlipNumber { get; set; }
+
+        [DataMember]
+        public string cTransferReason { get; set; }
+
+        [DataMember]
+        public string Address1 { get; set; }
+
+        [DataMember]
+        public string Address2 { get; set; }
+
+        [DataMember]
+        public string Address3 { get; set; }
+
+        [DataMember]
+        public string BookNumber { get; set; }
+
+        [DataMember]
+        public string CITY { get; set; }
+
+        [DataMember]
+        public string DisableCtrl { get; set; }
+
+        [DataMember]
+        public string EndSlipNumber { get; set; }
+
+        [DataMember]
+        public string MaxEntries { get; set; }
+
+        [DataMember]
+        public string NPICKUPQTY { get; set; }
+
+        [DataMember]
+        public string PINCODE { get; set; }
+
+        [DataMember]
+        public string STATE { get; set; }
+
+        [DataMember]
+        public string StartSerial { get; set; }
+    }
+}

@@ -1,0 +1,70 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetCashBankDetail
+    {
+        [DataMember]
+        public string CBNUMBER { get; set; }
+
+        [DataMember]
+        public string BANKCODE { get; set; }
+
+        [DataMember]
+        public string ChkGrdSelect { get; set; }
+
+        [DataMember]
+        public string BANKRECO { get; set; }
+
+        [DataMember]
+        public string BANKNAME { get; set; }
+
+        [DataMember]
+        public string EXCHANGE { get; set; }
+
+        [DataMember]
+        public string CMOBILE { get; set; }
+
+        [DataMember]
+        public string CSMSMESSAGE { get; set; }
+
+        [DataMember]
+        public string IsImage { get; set; }
+
+        [DataMember]
+        public string cNarration1 { get; set; }
+
+        [DataMember]
+        public string cNarration2 { get; set; }
+
+        [DataMember]
+        public string cNarration3 { get; set; }
+
+        [DataMember]
+        public string cNarration4 { get; set; }
+
+        [DataMember]
+        public string BRANCHCODE { get; set; }
+
+        [DataMember]
+        public string CBDATE { get; set; }
+
+        [DataMember]
+        public string CBNAME { get; set; }
+
+        [DataMember]
+        public string CBOOWNCODE { get; set; }
+
+        [DataMember]
+        public string CHEQUE { get; set; }
+
+        [DataMember]
+        public string CSENDSMS { get; set; }
+
+        [DataMember]
+        public string NPRODUCTCODE { get; set; }
+    }
+}

@@ -1,0 +1,22 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetClientScripCompany
+    {
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string CATEGORY { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetCommodityTurnOverBrowse
+    {
+        [DataMember]
+        public string CCOMPCODE { get; set; }
+
+        [DataMember]
+        public string CSTAMPCODE { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetCommodityTurnOverExtraDetails
+    {
+        [DataMember]
+        public string CHARGECODE { get; set; }
+
+        [DataMember]
+        public string INTERNALDESCRIPTION { get; set; }
+    }
+}

@@ -1,0 +1,46 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetConsolidatedScripBrkDetails
+    {
+        [DataMember]
+        public string BROKRATE { get; set; }
+
+        [DataMember]
+        public string BROKRS { get; set; }
+
+        [DataMember]
+        public string CONTBROK { get; set; }
+
+        [DataMember]
+        public string DBROKRATE { get; set; }
+
+        [DataMember]
+        public string DBROKRS { get; set; }
+
+        [DataMember]
+        public string OPENPOS { get; set; }
+
+        [DataMember]
+        public string OPPOSRS { get; set; }
+
+        [DataMember]
+        public string VSQAURERS { get; set; }
+
+        [DataMember]
+        public string VSQUARE { get; set; }
+
+        [DataMember]
+        public string BROKCODE { get; set; }
+
+        [DataMember]
+        public string SCRIPCODE { get; set; }
+
+        [DataMember]
+        public string SCRIPNAME { get; set; }
+    }
+}

@@ -1,0 +1,25 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetExchanges
+    {
+        [DataMember]
+        public string EXCHANGES { get; set; }
+
+        [DataMember]
+        public string MARKETTYPE { get; set; }
+
+        [DataMember]
+        public string SERIES { get; set; }
+
+        [DataMember]
+        public string STKCODE { get; set; }
+
+        [DataMember]
+        public string SYMBOL { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetExtraCodeMaster
+    {
+        [DataMember]
+        public string CHARGECODE { get; set; }
+
+        [DataMember]
+        public string INTERNALDESCRIPTION { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+    }
+}

@@ -1,0 +1,22 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetFamilyMaster
+    {
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string BRCODE { get; set; }
+
+        [DataMember]
+        public string FIBSACCT { get; set; }
+    }
+}

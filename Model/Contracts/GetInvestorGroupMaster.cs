@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetInvestorGroupMaster
+    {
+        [DataMember]
+        public string Country { get; set; }
+
+        [DataMember]
+        public string NROWNUMBER { get; set; }
+    }
+}

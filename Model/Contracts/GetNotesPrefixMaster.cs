@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetNotesPrefixMaster
+    {
+        [DataMember]
+        public string BookType { get; set; }
+
+        [DataMember]
+        public string Exchange { get; set; }
+
+        [DataMember]
+        public string NROWNUMBER { get; set; }
+    }
+}

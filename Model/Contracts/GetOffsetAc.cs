@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetOffsetAc
+    {
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public string OOWNCODE { get; set; }
+    }
+}

@@ -1,0 +1,25 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetOptionWriterBrokerage
+    {
+        [DataMember]
+        public string BROKDEFAULT { get; set; }
+
+        [DataMember]
+        public string NROWNUMBER { get; set; }
+
+        [DataMember]
+        public string BROKCODE { get; set; }
+
+        [DataMember]
+        public string BROKNAME { get; set; }
+
+        [DataMember]
+        public string MINBROK { get; set; }
+    }
+}

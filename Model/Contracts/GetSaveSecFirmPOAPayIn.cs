@@ -1,0 +1,55 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetSaveSecFirmPOAPayIn
+    {
+        [DataMember]
+        public string ccboSelectionCriteria { get; set; }
+
+        [DataMember]
+        public string DisableCtrl { get; set; }
+
+        [DataMember]
+        public string cccboFirm { get; set; }
+
+        [DataMember]
+        public string cleReasons { get; set; }
+
+        [DataMember]
+        public string ctxtCerSub { get; set; }
+
+        [DataMember]
+        public string ctxtDPID { get; set; }
+
+        [DataMember]
+        public string ctxtPOACode { get; set; }
+
+        [DataMember]
+        public string ctxtPOAID { get; set; }
+
+        [DataMember]
+        public string ctxtSeries { get; set; }
+
+        [DataMember]
+        public string DateSetting { get; set; }
+
+        [DataMember]
+        public string ctxtCheque { get; set; }
+
+        [DataMember]
+        public string lchkIgNBFC { get; set; }
+
+        [DataMember]
+        public string ncboTranto { get; set; }
+
+        [DataMember]
+        public string nchkDedDay { get; set; }
+
+        [DataMember]
+        public string ntxtBatchNo { get; set; }
+    }
+}

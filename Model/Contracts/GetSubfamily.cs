@@ -1,0 +1,25 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetSubfamily
+    {
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string BRCODE { get; set; }
+
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string CINTERESTCODE { get; set; }
+    }
+}

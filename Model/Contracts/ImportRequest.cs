@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ImportRequest
+    {
+        [DataMember]
+        public string Amount { get; set; }
+
+        [DataMember]
+        public string ChequeNo { get; set; }
+
+        [DataMember]
+        public string Clientcode { get; set; }
+
+        [DataMember]
+        public string Cms { get; set; }
+
+        [DataMember]
+        public string CurrStatus { get; set; }
+
+        [DataMember]
+        public string NewStatus { get; set; }
+
+        [DataMember]
+        public string ReferenceNo { get; set; }
+
+        [DataMember]
+        public string Remarks { get; set; }
+    }
+}

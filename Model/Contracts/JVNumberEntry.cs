@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class JVNumberEntry
+    {
+        [DataMember]
+        public string JVDate { get; set; }
+
+        [DataMember]
+        public string JVNumber { get; set; }
+
+        [DataMember]
+        public string Number { get; set; }
+    }
+}

@@ -1,0 +1,37 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class JobbingBrokSC
+    {
+        [DataMember]
+        public string BrokCode { get; set; }
+
+        [DataMember]
+        public string Cbooktypecode { get; set; }
+
+        [DataMember]
+        public string Cexchange { get; set; }
+
+        [DataMember]
+        public string Dtjobvalidupto { get; set; }
+
+        [DataMember]
+        public string NProductcode { get; set; }
+
+        [DataMember]
+        public string Cbooktype { get; set; }
+
+        [DataMember]
+        public string Cproddesc { get; set; }
+
+        [DataMember]
+        public string NBroktransno { get; set; }
+
+        [DataMember]
+        public string Rowid { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class JournalRegSC
+    {
+        [DataMember]
+        public string JVNUMBER { get; set; }
+
+        [DataMember]
+        public string IsImage { get; set; }
+
+        [DataMember]
+        public string VALLAN { get; set; }
+    }
+}

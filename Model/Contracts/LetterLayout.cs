@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class LetterLayout
+    {
+        [DataMember]
+        public string IsDefault { get; set; }
+
+        [DataMember]
+        public string LayoutName { get; set; }
+
+        [DataMember]
+        public string NReportCode { get; set; }
+
+        [DataMember]
+        public string LCDefault { get; set; }
+
+        [DataMember]
+        public string LayoutStream { get; set; }
+
+        [DataMember]
+        public string Status { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class MargeMenuRoleSC
+    {
+        [DataMember]
+        public string CROLEMENUFLAG { get; set; }
+
+        [DataMember]
+        public string CYNFLAG { get; set; }
+
+        [DataMember]
+        public string NROLEMENUNIQUEID { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class MarkUnmarkDetails
+    {
+        [DataMember]
+        public string RowState { get; set; }
+
+        [DataMember]
+        public string ORIGNALNO { get; set; }
+    }
+}

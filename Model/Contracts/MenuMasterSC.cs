@@ -1,0 +1,22 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class MenuMasterSC
+    {
+        [DataMember]
+        public string CMENUIN { get; set; }
+
+        [DataMember]
+        public string MENUFLAG { get; set; }
+
+        [DataMember]
+        public string NASPUNIQUEID { get; set; }
+
+        [DataMember]
+        public string CBRLVLNAME { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class MenuRolSC
+    {
+        [DataMember]
+        public string AccessFlag { get; set; }
+
+        [DataMember]
+        public string granted_role { get; set; }
+    }
+}

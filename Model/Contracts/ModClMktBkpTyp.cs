@@ -1,0 +1,52 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModClMktBkpTyp
+    {
+        [DataMember]
+        public string CFILENAME { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string CFILETYPE { get; set; }
+
+        [DataMember]
+        public string COPERATION { get; set; }
+
+        [DataMember]
+        public string CEXCHANGE { get; set; }
+
+        [DataMember]
+        public string DTRANDATE { get; set; }
+
+        [DataMember]
+        public string CBOOKTYPE { get; set; }
+
+        [DataMember]
+        public string CNEWFILENAME { get; set; }
+
+        [DataMember]
+        public string CRESPONSEMSG { get; set; }
+
+        [DataMember]
+        public string CBOOKTYPECODE { get; set; }
+
+        [DataMember]
+        public string IsFileExists { get; set; }
+
+        [DataMember]
+        public string NSettlement { get; set; }
+
+        [DataMember]
+        public string CSEGMENTPERMITTED { get; set; }
+
+        [DataMember]
+        public string tcMainFilename { get; set; }
+    }
+}

@@ -1,0 +1,67 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModDematDetails
+    {
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
+
+        [DataMember]
+        public string RowId { get; set; }
+
+        [DataMember]
+        public string NSTKPICKUP { get; set; }
+
+        [DataMember]
+        public string CBGCOLOR { get; set; }
+
+        [DataMember]
+        public string CBRANCHCODE { get; set; }
+
+        [DataMember]
+        public string NINDICATOR { get; set; }
+
+        [DataMember]
+        public string nDeleteRecord { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string CCLIENTGIVDEPOSITORY { get; set; }
+
+        [DataMember]
+        public string NPRODUCTCODE { get; set; }
+
+        [DataMember]
+        public string CBENDPCODE { get; set; }
+
+        [DataMember]
+        public string CBENDPID { get; set; }
+
+        [DataMember]
+        public string CCLIENTDPCODE { get; set; }
+
+        [DataMember]
+        public string CCLIENTDPID { get; set; }
+
+        [DataMember]
+        public string CDEMATGRADE { get; set; }
+
+        [DataMember]
+        public string CGIVDEPOSITORY { get; set; }
+
+        [DataMember]
+        public string CPAYOUTSTATUS { get; set; }
+
+        [DataMember]
+        public string CPOAACCOUNT { get; set; }
+
+        [DataMember]
+        public string FINBALANCE { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModFTPositionExport
+    {
+        [DataMember]
+        public string EXCHANGE { get; set; }
+
+        [DataMember]
+        public string ERROR { get; set; }
+
+        [DataMember]
+        public string CREMARKS { get; set; }
+    }
+}

@@ -1,0 +1,154 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModMarginMoneySC
+    {
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string CCOUNTRY { get; set; }
+
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
+
+        [DataMember]
+        public string CCITY { get; set; }
+
+        [DataMember]
+        public string CSTATE { get; set; }
+
+        [DataMember]
+        public string CEXCHCODE { get; set; }
+
+        [DataMember]
+        public string CCORRCITY { get; set; }
+
+        [DataMember]
+        public string CCORRSTATE { get; set; }
+
+        [DataMember]
+        public string ValueEdited { get; set; }
+
+        [DataMember]
+        public string CBOOKTYPE { get; set; }
+
+        [DataMember]
+        public string CClifomarac { get; set; }
+
+        [DataMember]
+        public string CSCRIPCODE { get; set; }
+
+        [DataMember]
+        public string CCORRCOUNTRY { get; set; }
+
+        [DataMember]
+        public string CChargecf { get; set; }
+
+        [DataMember]
+        public string NCLISTT { get; set; }
+
+        [DataMember]
+        public string dvalidupto { get; set; }
+
+        [DataMember]
+        public string CBOOKTYPECODE { get; set; }
+
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
+
+        [DataMember]
+        public string ChargeCode { get; set; }
+
+        [DataMember]
+        public string DTRANSACTIONDATE { get; set; }
+
+        [DataMember]
+        public string NSTTDIFF { get; set; }
+
+        [DataMember]
+        public string NTOTDIFF { get; set; }
+
+        [DataMember]
+        public string CADDRESS1 { get; set; }
+
+        [DataMember]
+        public string CADDRESS2 { get; set; }
+
+        [DataMember]
+        public string CADDRESS3 { get; set; }
+
+        [DataMember]
+        public string CCITYNONINDIA { get; set; }
+
+        [DataMember]
+        public string CCORRADDRESS1 { get; set; }
+
+        [DataMember]
+        public string CCORRADDRESS2 { get; set; }
+
+        [DataMember]
+        public string CCORRADDRESS3 { get; set; }
+
+        [DataMember]
+        public string CCincludemtmmargin { get; set; }
+
+        [DataMember]
+        public string CCpostmargintomarginaccount { get; set; }
+
+        [DataMember]
+        public string CCspanextra { get; set; }
+
+        [DataMember]
+        public string CMarginsep { get; set; }
+
+        [DataMember]
+        public string CSTATENONINDIA { get; set; }
+
+        [DataMember]
+        public string CSTDNO { get; set; }
+
+        [DataMember]
+        public string FAX { get; set; }
+
+        [DataMember]
+        public string MOBILE { get; set; }
+
+        [DataMember]
+        public string NCORRPINCODE { get; set; }
+
+        [DataMember]
+        public string NEXCHANGESTT { get; set; }
+
+        [DataMember]
+        public string NPINCODE { get; set; }
+
+        [DataMember]
+        public string NSETTLEMENT { get; set; }
+
+        [DataMember]
+        public string NSTAMPDIFF { get; set; }
+
+        [DataMember]
+        public string PAGER { get; set; }
+
+        [DataMember]
+        public string REFERRED { get; set; }
+
+        [DataMember]
+        public string TEL1 { get; set; }
+
+        [DataMember]
+        public string TEL2 { get; set; }
+
+        [DataMember]
+        public string TEL3 { get; set; }
+
+        [DataMember]
+        public string nbroktranno { get; set; }
+    }
+}

@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModMasterLabelSC
+    {
+        [DataMember]
+        public string NENDTO { get; set; }
+
+        [DataMember]
+        public string NSTARTFROM { get; set; }
+
+        [DataMember]
+        public string CDATATYPE { get; set; }
+
+        [DataMember]
+        public string CLABELIDENTIFIER { get; set; }
+
+        [DataMember]
+        public string DENDFROM { get; set; }
+
+        [DataMember]
+        public string DSTARTFROM { get; set; }
+    }
+}

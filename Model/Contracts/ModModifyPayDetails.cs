@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModModifyPayDetails
+    {
+        [DataMember]
+        public string AcceptedAmount { get; set; }
+
+        [DataMember]
+        public string AcceptedMode { get; set; }
+
+        [DataMember]
+        public string ClientCode { get; set; }
+
+        [DataMember]
+        public string CurrentStatus { get; set; }
+
+        [DataMember]
+        public string NewStatus { get; set; }
+
+        [DataMember]
+        public string Remark { get; set; }
+
+        [DataMember]
+        public string Token { get; set; }
+
+        [DataMember]
+        public string VoucherNumber { get; set; }
+    }
+}

@@ -1,0 +1,40 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModOfflineOrderEntryGrid
+    {
+        [DataMember]
+        public string ScriptCode { get; set; }
+
+        [DataMember]
+        public string clientCode { get; set; }
+
+        [DataMember]
+        public string Check { get; set; }
+
+        [DataMember]
+        public string Market { get; set; }
+
+        [DataMember]
+        public string Quantity { get; set; }
+
+        [DataMember]
+        public string BS { get; set; }
+
+        [DataMember]
+        public string OT { get; set; }
+
+        [DataMember]
+        public string Price { get; set; }
+
+        [DataMember]
+        public string SecurityName { get; set; }
+
+        [DataMember]
+        public string clientName { get; set; }
+    }
+}

@@ -1,0 +1,25 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModOrderPassonUpload
+    {
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string NORDERPASSON1 { get; set; }
+
+        [DataMember]
+        public string NORDERPASSON2 { get; set; }
+
+        [DataMember]
+        public string NORDERPASSON3 { get; set; }
+
+        [DataMember]
+        public string NORDERPASSON4 { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModSebiFlushClient
+    {
+        [DataMember]
+        public string cClientcode { get; set; }
+
+        [DataMember]
+        public string dTransactiondate { get; set; }
+    }
+}

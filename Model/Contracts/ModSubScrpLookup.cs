@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModSubScrpLookup
+    {
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string cchargecode { get; set; }
+    }
+}

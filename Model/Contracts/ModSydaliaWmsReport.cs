@@ -1,0 +1,40 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModSydaliaWmsReport
+    {
+        [DataMember]
+        public string IC2OR3INONE { get; set; }
+
+        [DataMember]
+        public string ICSCHEDULER { get; set; }
+
+        [DataMember]
+        public string IDENDDATE { get; set; }
+
+        [DataMember]
+        public string IDLEDGERDATE { get; set; }
+
+        [DataMember]
+        public string IDSTARTDATE { get; set; }
+
+        [DataMember]
+        public string INACTIVECLIENTS { get; set; }
+
+        [DataMember]
+        public string INBANKWMSFLAG { get; set; }
+
+        [DataMember]
+        public string INENTIREDATE { get; set; }
+
+        [DataMember]
+        public string INMODIFIEDDATE { get; set; }
+
+        [DataMember]
+        public string INWMSFLAG { get; set; }
+    }
+}

@@ -1,0 +1,73 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModelValtetoScheduler
+    {
+        [DataMember]
+        public string queryString { get; set; }
+
+        [DataMember]
+        public string OptionName { get; set; }
+
+        [DataMember]
+        public string url { get; set; }
+
+        [DataMember]
+        public string JobName { get; set; }
+
+        [DataMember]
+        public string jobFor { get; set; }
+
+        [DataMember]
+        public string IsRunJob { get; set; }
+
+        [DataMember]
+        public string JobParamFileName { get; set; }
+
+        [DataMember]
+        public string isFTPNeeded { get; set; }
+
+        [DataMember]
+        public string jobtype { get; set; }
+
+        [DataMember]
+        public string JobInterval { get; set; }
+
+        [DataMember]
+        public string JobStartDate { get; set; }
+
+        [DataMember]
+        public string JobStartTime { get; set; }
+
+        [DataMember]
+        public string jobParam { get; set; }
+
+        [DataMember]
+        public string mcJobEndDateTime { get; set; }
+
+        [DataMember]
+        public string FileLocation { get; set; }
+
+        [DataMember]
+        public string Status { get; set; }
+
+        [DataMember]
+        public string FTPLocation { get; set; }
+
+        [DataMember]
+        public string FTPPassword { get; set; }
+
+        [DataMember]
+        public string FTPUserName { get; set; }
+
+        [DataMember]
+        public string JobEndDate { get; set; }
+
+        [DataMember]
+        public string JobEndTime { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class MyTabSignal
+    {
+        [DataMember]
+        public string MyPageStatus { get; set; }
+
+        [DataMember]
+        public string MyTitle { get; set; }
+    }
+}

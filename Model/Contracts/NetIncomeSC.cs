@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class NetIncomeSC
+    {
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string cFirmNum { get; set; }
+
+        [DataMember]
+        public string CTOTALEXPENCES { get; set; }
+
+        [DataMember]
+        public string CTOTALINCOME { get; set; }
+
+        [DataMember]
+        public string NTOTEXPENCES { get; set; }
+
+        [DataMember]
+        public string NTOTINCOME { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class NotionalPrfLossSummaryCriteria
+    {
+        [DataMember]
+        public string OperatorCriteria { get; set; }
+
+        [DataMember]
+        public string TransactionDate { get; set; }
+    }
+}

@@ -1,0 +1,94 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class OffDeCrExeParm
+    {
+        [DataMember]
+        public string ICFINANCIALYEAR { get; set; }
+
+        [DataMember]
+        public string ICFIRSTEXCHANGE { get; set; }
+
+        [DataMember]
+        public string ICNARRATIONLINE1 { get; set; }
+
+        [DataMember]
+        public string ICNARRATIONLINE2 { get; set; }
+
+        [DataMember]
+        public string ICNARRATIONLINE3 { get; set; }
+
+        [DataMember]
+        public string ICNARRATIONLINE4 { get; set; }
+
+        [DataMember]
+        public string ICOFFSETACCOUNT { get; set; }
+
+        [DataMember]
+        public string ICSECONDEXCHANGE { get; set; }
+
+        [DataMember]
+        public string ICSERIES { get; set; }
+
+        [DataMember]
+        public string ICSERIESTAG { get; set; }
+
+        [DataMember]
+        public string IDOFFSETDATE { get; set; }
+
+        [DataMember]
+        public string IDSECOFFSETDATE { get; set; }
+
+        [DataMember]
+        public string IDTRANSACTIONDATE { get; set; }
+
+        [DataMember]
+        public string INIGNOREBILLTOBILL { get; set; }
+
+        [DataMember]
+        public string ININCLUDEMARGIN { get; set; }
+
+        [DataMember]
+        public string INONESIDECREDIT { get; set; }
+
+        [DataMember]
+        public string INPRODUCTCODE { get; set; }
+
+        [DataMember]
+        public string INPRODUCTCODE2 { get; set; }
+
+        [DataMember]
+        public string INPRODUCTSELECTION { get; set; }
+
+        [DataMember]
+        public string OPTIONTYP { get; set; }
+
+        [DataMember]
+        public string RowId { get; set; }
+
+        [DataMember]
+        public string TCPRODUCTTYPE { get; set; }
+
+        [DataMember]
+        public string icfirmnumber { get; set; }
+
+        [DataMember]
+        public string inignoreexchange { get; set; }
+
+        [DataMember]
+        public string inignoreinactiveclient { get; set; }
+
+        [DataMember]
+        public string tdEnddate { get; set; }
+
+        [DataMember]
+        public string tdTransactiondate { get; set; }
+
+        [DataMember]
+        public string Status { get; set; }
+    }
+}

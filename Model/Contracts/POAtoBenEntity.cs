@@ -1,0 +1,61 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class POAtoBenEntity
+    {
+        [DataMember]
+        public string DisableCtrl { get; set; }
+
+        [DataMember]
+        public string ExchBookType { get; set; }
+
+        [DataMember]
+        public string cBenSelection { get; set; }
+
+        [DataMember]
+        public string cCertSub { get; set; }
+
+        [DataMember]
+        public string cChque { get; set; }
+
+        [DataMember]
+        public string cPOAcode { get; set; }
+
+        [DataMember]
+        public string cPOAdpid { get; set; }
+
+        [DataMember]
+        public string cPOAid { get; set; }
+
+        [DataMember]
+        public string cReason { get; set; }
+
+        [DataMember]
+        public string cReasonForTrans { get; set; }
+
+        [DataMember]
+        public string cSelectionCriteriaFinal { get; set; }
+
+        [DataMember]
+        public string cSeries { get; set; }
+
+        [DataMember]
+        public string cTransferReason { get; set; }
+
+        [DataMember]
+        public string DateSetting { get; set; }
+
+        [DataMember]
+        public string lnHairCut { get; set; }
+
+        [DataMember]
+        public string lnIgnoreAmt { get; set; }
+
+        [DataMember]
+        public string cSelectionCriteriaValMemb { get; set; }
+    }
+}

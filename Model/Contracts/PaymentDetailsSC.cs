@@ -1,0 +1,61 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class PaymentDetailsSC
+    {
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string CSTATUS { get; set; }
+
+        [DataMember]
+        public string NSTATE { get; set; }
+
+        [DataMember]
+        public string CEXPORTCRITERIA { get; set; }
+
+        [DataMember]
+        public string NCHEQUEFROM { get; set; }
+
+        [DataMember]
+        public string NCHEQUETO { get; set; }
+
+        [DataMember]
+        public string DENDDATE { get; set; }
+
+        [DataMember]
+        public string DSTARTDATE { get; set; }
+
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public string BankAcNumber { get; set; }
+
+        [DataMember]
+        public string BankCity { get; set; }
+
+        [DataMember]
+        public string CACCEPTEDMODE { get; set; }
+
+        [DataMember]
+        public string CCHEQUENO { get; set; }
+
+        [DataMember]
+        public string CBANKCODE { get; set; }
+
+        [DataMember]
+        public string CRTGSFORMAT { get; set; }
+
+        [DataMember]
+        public string CVOUCHERNUMBER { get; set; }
+
+        [DataMember]
+        public string NPHYCHEQUENO { get; set; }
+    }
+}

@@ -1,0 +1,22 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class PledgeDetails
+    {
+        [DataMember]
+        public string CDPCODE { get; set; }
+
+        [DataMember]
+        public string CDPID { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string NEXCHANGEMARGIN { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class PledgeUnpledgeSC
+    {
+        [DataMember]
+        public string CDPCODE { get; set; }
+
+        [DataMember]
+        public string CPLEDGEECODE { get; set; }
+
+        [DataMember]
+        public string nExchange { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class PrePrintedCommonContractNCDEXSC
+    {
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string BRANCHCODE { get; set; }
+
+        [DataMember]
+        public string cExchCode { get; set; }
+    }
+}

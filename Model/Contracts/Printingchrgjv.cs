@@ -1,0 +1,22 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class Printingchrgjv
+    {
+        [DataMember]
+        public string _NSEL { get; set; }
+
+        [DataMember]
+        public string DPRINTDATE { get; set; }
+
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string REPORTCODE { get; set; }
+    }
+}

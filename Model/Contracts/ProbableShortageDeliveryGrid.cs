@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ProbableShortageDeliveryGrid
+    {
+        [DataMember]
+        public string CMOBILE { get; set; }
+
+        [DataMember]
+        public string GridExpand { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
+
+        [DataMember]
+        public string CSENDSMS { get; set; }
+
+        [DataMember]
+        public string CSMSMESSAGE { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ProductMasterDetailSC
+    {
+        [DataMember]
+        public string Productname { get; set; }
+
+        [DataMember]
+        public string Productcode { get; set; }
+
+        [DataMember]
+        public string Cprodflag { get; set; }
+    }
+}

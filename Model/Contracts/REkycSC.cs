@@ -1,0 +1,25 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class REkycSC
+    {
+        [DataMember]
+        public string CREQUESTTYPE { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string NEKYCDOUCMENTNO { get; set; }
+
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public string IsReadOnly { get; set; }
+    }
+}

@@ -1,0 +1,181 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class RemissierDetail1SC
+    {
+        [DataMember]
+        public string Csubrok11 { get; set; }
+
+        [DataMember]
+        public string Csubrok12 { get; set; }
+
+        [DataMember]
+        public string Subrok13 { get; set; }
+
+        [DataMember]
+        public string Subrok14 { get; set; }
+
+        [DataMember]
+        public string Deliveryrate11 { get; set; }
+
+        [DataMember]
+        public string Deliveryrate12 { get; set; }
+
+        [DataMember]
+        public string Deliveryrate13 { get; set; }
+
+        [DataMember]
+        public string Deliveryrate14 { get; set; }
+
+        [DataMember]
+        public string Futuresrate11 { get; set; }
+
+        [DataMember]
+        public string Futuresrate12 { get; set; }
+
+        [DataMember]
+        public string Futuresrate13 { get; set; }
+
+        [DataMember]
+        public string Futuresrate14 { get; set; }
+
+        [DataMember]
+        public string Jobbingrate11 { get; set; }
+
+        [DataMember]
+        public string Jobbingrate12 { get; set; }
+
+        [DataMember]
+        public string Jobbingrate13 { get; set; }
+
+        [DataMember]
+        public string Jobbingrate14 { get; set; }
+
+        [DataMember]
+        public string Optionrate11 { get; set; }
+
+        [DataMember]
+        public string Optionrate12 { get; set; }
+
+        [DataMember]
+        public string Optionrate13 { get; set; }
+
+        [DataMember]
+        public string Optionrate14 { get; set; }
+
+        [DataMember]
+        public string IsReadOnly { get; set; }
+
+        [DataMember]
+        public string OldJobbingrate1 { get; set; }
+
+        [DataMember]
+        public string OldJobbingrate2 { get; set; }
+
+        [DataMember]
+        public string OldJobbingrate3 { get; set; }
+
+        [DataMember]
+        public string OldJobbingrate4 { get; set; }
+
+        [DataMember]
+        public string OldOptionrate1 { get; set; }
+
+        [DataMember]
+        public string OldOptionrate2 { get; set; }
+
+        [DataMember]
+        public string OldOptionrate3 { get; set; }
+
+        [DataMember]
+        public string OldOptionrate4 { get; set; }
+
+        [DataMember]
+        public string OldDeliveryrate1 { get; set; }
+
+        [DataMember]
+        public string OldDeliveryrate2 { get; set; }
+
+        [DataMember]
+        public string OldDeliveryrate3 { get; set; }
+
+        [DataMember]
+        public string OldDeliveryrate4 { get; set; }
+
+        [DataMember]
+        public string OldFuturerate1 { get; set; }
+
+        [DataMember]
+        public string OldFuturerate2 { get; set; }
+
+        [DataMember]
+        public string OldFuturerate3 { get; set; }
+
+        [DataMember]
+        public string OldFuturerate4 { get; set; }
+
+        [DataMember]
+        public string cClientnotes { get; set; }
+
+        [DataMember]
+        public string OldcVolBrokCode1 { get; set; }
+
+        [DataMember]
+        public string OldcVolBrokCode11 { get; set; }
+
+        [DataMember]
+        public string OldcVolBrokCode12 { get; set; }
+
+        [DataMember]
+        public string OldcVolBrokCode13 { get; set; }
+
+        [DataMember]
+        public string OldcVolBrokCode14 { get; set; }
+
+        [DataMember]
+        public string OldcVolBrokCode2 { get; set; }
+
+        [DataMember]
+        public string OldcVolBrokCode3 { get; set; }
+
+        [DataMember]
+        public string OldcVolBrokCode4 { get; set; }
+
+        [DataMember]
+        public string Baseorfloor { get; set; }
+
+        [DataMember]
+        public string Futbaseorfloor { get; set; }
+
+        [DataMember]
+        public string Optbaseorfloor { get; set; }
+
+        [DataMember]
+        public string csdoBankbaseorfloor { get; set; }
+
+        [DataMember]
+        public string csdoNiftybaseorfloor { get; set; }
+
+        [DataMember]
+        public string csdoStockBaseorfloor { get; set; }
+
+        [DataMember]
+        public string cvolbrok11 { get; set; }
+
+        [DataMember]
+        public string cvolbrok12 { get; set; }
+
+        [DataMember]
+        public string cvolbrok13 { get; set; }
+
+        [DataMember]
+        public string cvolbrok14 { get; set; }
+
+        [DataMember]
+        public string dtvalidupto { get; set; }
+    }
+}

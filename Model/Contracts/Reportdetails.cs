@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class Reportdetails
+    {
+        [DataMember]
+        public string ReportCode { get; set; }
+
+        [DataMember]
+        public string Strtfinancial { get; set; }
+
+        [DataMember]
+        public string Transdt { get; set; }
+
+        [DataMember]
+        public string Endfinancial { get; set; }
+
+        [DataMember]
+        public string CheckSelctn { get; set; }
+
+        [DataMember]
+        public string Multiselection { get; set; }
+    }
+}

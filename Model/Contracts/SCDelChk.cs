@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class SCDelChk
+    {
+        [DataMember]
+        public string Active { get; set; }
+
+        [DataMember]
+        public string CDELIVERY { get; set; }
+
+        [DataMember]
+        public string MarkDel { get; set; }
+
+        [DataMember]
+        public string NMISMATCHQTY { get; set; }
+
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string CLIENTNAME { get; set; }
+    }
+}

@@ -1,0 +1,82 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ScJvImport
+    {
+        [DataMember]
+        public string icdrcrindicator { get; set; }
+
+        [DataMember]
+        public string inSelected { get; set; }
+
+        [DataMember]
+        public string inamount { get; set; }
+
+        [DataMember]
+        public string icvoucherno { get; set; }
+
+        [DataMember]
+        public string SourceUpdated { get; set; }
+
+        [DataMember]
+        public string icstatus { get; set; }
+
+        [DataMember]
+        public string isError { get; set; }
+
+        [DataMember]
+        public string icBookTypecode { get; set; }
+
+        [DataMember]
+        public string icbranchcode { get; set; }
+
+        [DataMember]
+        public string icclientcode { get; set; }
+
+        [DataMember]
+        public string icexchange { get; set; }
+
+        [DataMember]
+        public string icnarration1 { get; set; }
+
+        [DataMember]
+        public string icnarration2 { get; set; }
+
+        [DataMember]
+        public string icnarration3 { get; set; }
+
+        [DataMember]
+        public string icnarration4 { get; set; }
+
+        [DataMember]
+        public string icspecialjv { get; set; }
+
+        [DataMember]
+        public string idvoucherdate { get; set; }
+
+        [DataMember]
+        public string inPrintChrg1 { get; set; }
+
+        [DataMember]
+        public string inPrintChrg2 { get; set; }
+
+        [DataMember]
+        public string inPrintChrg3 { get; set; }
+
+        [DataMember]
+        public string inentryindicator { get; set; }
+
+        [DataMember]
+        public string inproductcode { get; set; }
+
+        [DataMember]
+        public string insettlement { get; set; }
+
+        [DataMember]
+        public string insubproductcode { get; set; }
+    }
+}

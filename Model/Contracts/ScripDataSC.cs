@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ScripDataSC
+    {
+        [DataMember]
+        public string CALLOC { get; set; }
+
+        [DataMember]
+        public string NSTARTRATIO { get; set; }
+
+        [DataMember]
+        public string tdValiduptodt { get; set; }
+
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
+
+        [DataMember]
+        public string CSYMBOL { get; set; }
+
+        [DataMember]
+        public string NENDRATIO { get; set; }
+
+        [DataMember]
+        public string tdStartdt { get; set; }
+
+        [DataMember]
+        public string CISINCODE { get; set; }
+    }
+}

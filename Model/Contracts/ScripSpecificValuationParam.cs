@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ScripSpecificValuationParam
+    {
+        [DataMember]
+        public string ClientCode { get; set; }
+
+        [DataMember]
+        public string AngleSelcn { get; set; }
+
+        [DataMember]
+        public string ClientName { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class Scriplist
+    {
+        [DataMember]
+        public string SCRIPCODE { get; set; }
+
+        [DataMember]
+        public string SCRIPNAME { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ScripwiseDet
+    {
+        [DataMember]
+        public string Bkdate { get; set; }
+
+        [DataMember]
+        public string MrktLot { get; set; }
+
+        [DataMember]
+        public string ScripCode { get; set; }
+    }
+}

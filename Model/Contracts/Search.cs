@@ -1,0 +1,25 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class Search
+    {
+        [DataMember]
+        public string AccountCode { get; set; }
+
+        [DataMember]
+        public string Groupcode { get; set; }
+
+        [DataMember]
+        public string AccountName { get; set; }
+
+        [DataMember]
+        public string BranchCode { get; set; }
+
+        [DataMember]
+        public string Ccode { get; set; }
+    }
+}

@@ -1,0 +1,37 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class SegmentActivationDetailsSC
+    {
+        [DataMember]
+        public string Cexchcode { get; set; }
+
+        [DataMember]
+        public string Csegmentactivation { get; set; }
+
+        [DataMember]
+        public string Creasonforactivation { get; set; }
+
+        [DataMember]
+        public string Cflag { get; set; }
+
+        [DataMember]
+        public string cOdindietflag { get; set; }
+
+        [DataMember]
+        public string Dtclosuredate { get; set; }
+
+        [DataMember]
+        public string cPanstatus { get; set; }
+
+        [DataMember]
+        public string dPanValidationdate { get; set; }
+
+        [DataMember]
+        public string dUCCRegddate { get; set; }
+    }
+}

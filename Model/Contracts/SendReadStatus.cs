@@ -1,0 +1,46 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class SendReadStatus
+    {
+        [DataMember]
+        public string ClCode { get; set; }
+
+        [DataMember]
+        public string RptCode { get; set; }
+
+        [DataMember]
+        public string Status { get; set; }
+
+        [DataMember]
+        public string OperationType { get; set; }
+
+        [DataMember]
+        public string ClName { get; set; }
+
+        [DataMember]
+        public string Emaildt { get; set; }
+
+        [DataMember]
+        public string RptName { get; set; }
+
+        [DataMember]
+        public string Sender { get; set; }
+
+        [DataMember]
+        public string Transdt { get; set; }
+
+        [DataMember]
+        public string cBranchCode { get; set; }
+
+        [DataMember]
+        public string cClientCode { get; set; }
+
+        [DataMember]
+        public string cStatus { get; set; }
+    }
+}

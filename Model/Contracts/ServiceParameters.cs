@@ -1,0 +1,103 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ServiceParameters
+    {
+        [DataMember]
+        public string Table { get; set; }
+
+        [DataMember]
+        public string Criteria { get; set; }
+
+        [DataMember]
+        public string Exch { get; set; }
+
+        [DataMember]
+        public string Product { get; set; }
+
+        [DataMember]
+        public string TblClientCollateral { get; set; }
+
+        [DataMember]
+        public string TblClientSebiMTF { get; set; }
+
+        [DataMember]
+        public string TblFDRCollateral { get; set; }
+
+        [DataMember]
+        public string TblOpenDt { get; set; }
+
+        [DataMember]
+        public string TblStrike { get; set; }
+
+        [DataMember]
+        public string AsonDate { get; set; }
+
+        [DataMember]
+        public string BonusMul { get; set; }
+
+        [DataMember]
+        public string Date { get; set; }
+
+        [DataMember]
+        public string ExchBooktypeSEBIMTF { get; set; }
+
+        [DataMember]
+        public string ExchangeBookType { get; set; }
+
+        [DataMember]
+        public string Flag { get; set; }
+
+        [DataMember]
+        public string FutHawalaRate { get; set; }
+
+        [DataMember]
+        public string IncIgTrd { get; set; }
+
+        [DataMember]
+        public string Inclautofile { get; set; }
+
+        [DataMember]
+        public string Inclquantity { get; set; }
+
+        [DataMember]
+        public string LedgerDate { get; set; }
+
+        [DataMember]
+        public string ModFacVal { get; set; }
+
+        [DataMember]
+        public string NSEEXERVTParam { get; set; }
+
+        [DataMember]
+        public string ODDigitPerct { get; set; }
+
+        [DataMember]
+        public string ParSett { get; set; }
+
+        [DataMember]
+        public string PreviousDate { get; set; }
+
+        [DataMember]
+        public string Reduction { get; set; }
+
+        [DataMember]
+        public string Scrip { get; set; }
+
+        [DataMember]
+        public string StockValDt { get; set; }
+
+        [DataMember]
+        public string UDS1 { get; set; }
+
+        [DataMember]
+        public string UDS2 { get; set; }
+
+        [DataMember]
+        public string suspAccList { get; set; }
+    }
+}

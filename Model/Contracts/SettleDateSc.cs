@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class SettleDateSc
+    {
+        [DataMember]
+        public string DSTARTDATE { get; set; }
+
+        [DataMember]
+        public string CBOOKTYPECODE { get; set; }
+
+        [DataMember]
+        public string DENDDATE { get; set; }
+    }
+}

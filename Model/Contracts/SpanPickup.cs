@@ -1,0 +1,25 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class SpanPickup
+    {
+        [DataMember]
+        public string cChargeCode { get; set; }
+
+        [DataMember]
+        public string nInitialMargin { get; set; }
+
+        [DataMember]
+        public string nMTMMargin { get; set; }
+
+        [DataMember]
+        public string EXCHCODE { get; set; }
+
+        [DataMember]
+        public string NROWNUMBER { get; set; }
+    }
+}

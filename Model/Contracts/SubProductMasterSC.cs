@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class SubProductMasterSC
+    {
+        [DataMember]
+        public string NROWNUMBER { get; set; }
+
+        [DataMember]
+        public string NPRODUCTCODE { get; set; }
+
+        [DataMember]
+        public string NSUBPRODUCTCODE { get; set; }
+
+        [DataMember]
+        public string CPRODUCTDESCRIPTION { get; set; }
+
+        [DataMember]
+        public string icuact { get; set; }
+
+        [DataMember]
+        public string oresult { get; set; }
+    }
+}

@@ -1,0 +1,106 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class dealerranking
+    {
+        [DataMember]
+        public string tcoptname { get; set; }
+
+        [DataMember]
+        public string passCSVFile { get; set; }
+
+        [DataMember]
+        public string tcBranchfilter { get; set; }
+
+        [DataMember]
+        public string tcExchangefilter { get; set; }
+
+        [DataMember]
+        public string tcBooktypefilter { get; set; }
+
+        [DataMember]
+        public string tcCgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcFirmFilter { get; set; }
+
+        [DataMember]
+        public string tcIgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcNarrationline1 { get; set; }
+
+        [DataMember]
+        public string tcNarrationline2 { get; set; }
+
+        [DataMember]
+        public string tcNarrationline3 { get; set; }
+
+        [DataMember]
+        public string tcNarrationline4 { get; set; }
+
+        [DataMember]
+        public string tcOffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcProductfilter { get; set; }
+
+        [DataMember]
+        public string tcRegionfilter { get; set; }
+
+        [DataMember]
+        public string tcSgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcSpecialbooktypecode { get; set; }
+
+        [DataMember]
+        public string tcSpecialjv { get; set; }
+
+        [DataMember]
+        public string tcUgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcZonefilter { get; set; }
+
+        [DataMember]
+        public string tcoutputselc { get; set; }
+
+        [DataMember]
+        public string tcseriestag { get; set; }
+
+        [DataMember]
+        public string tdEnddt { get; set; }
+
+        [DataMember]
+        public string tdJournaldate { get; set; }
+
+        [DataMember]
+        public string tdStartdt { get; set; }
+
+        [DataMember]
+        public string tnEntireBooktype { get; set; }
+
+        [DataMember]
+        public string tnEntireExchange { get; set; }
+
+        [DataMember]
+        public string tnEntireZone { get; set; }
+
+        [DataMember]
+        public string tnEntirebranch { get; set; }
+
+        [DataMember]
+        public string tnEntirefirm { get; set; }
+
+        [DataMember]
+        public string tnEntireregion { get; set; }
+
+        [DataMember]
+        public string tnSpecialvallan { get; set; }
+    }
+}

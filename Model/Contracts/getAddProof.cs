@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getAddProof
+    {
+        [DataMember]
+        public string CMAINADDPROOFID { get; set; }
+
+        [DataMember]
+        public string CMAINADDPROOFDESC { get; set; }
+    }
+}

@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getBankrecostatementSC2
+    {
+        [DataMember]
+        public string DBDATE { get; set; }
+
+        [DataMember]
+        public string VOUAMT { get; set; }
+
+        [DataMember]
+        public string CBDATE { get; set; }
+
+        [DataMember]
+        public string CBNUMBER { get; set; }
+
+        [DataMember]
+        public string CHEQUE { get; set; }
+
+        [DataMember]
+        public string CLIENTNAME { get; set; }
+
+        [DataMember]
+        public string CLIENTOCODE { get; set; }
+
+        [DataMember]
+        public string DESC1 { get; set; }
+    }
+}

@@ -1,0 +1,13 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getBankrecostatementSC3
+    {
+        [DataMember]
+        public string FINCLOSE { get; set; }
+    }
+}

@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getBankrecostatementSC4
+    {
+        [DataMember]
+        public string NDEBITAMOUNT { get; set; }
+
+        [DataMember]
+        public string TRANDATE { get; set; }
+
+        [DataMember]
+        public string CCHEQUENO { get; set; }
+
+        [DataMember]
+        public string CDEPOSITBRANCH { get; set; }
+
+        [DataMember]
+        public string CPARTICULARS { get; set; }
+
+        [DataMember]
+        public string DTRANDATE { get; set; }
+
+        [DataMember]
+        public string DVALUEDATE { get; set; }
+
+        [DataMember]
+        public string NENTRYNUMBER { get; set; }
+    }
+}

@@ -1,0 +1,124 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getClientlisttable
+    {
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public string BRCODE { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string RECORDNUMBER { get; set; }
+
+        [DataMember]
+        public string FAMILY { get; set; }
+
+        [DataMember]
+        public string FIBSTYPE { get; set; }
+
+        [DataMember]
+        public string TOMailAddress { get; set; }
+
+        [DataMember]
+        public string CINTRODUCERCODE { get; set; }
+
+        [DataMember]
+        public string CRELATIONSHIPCODE { get; set; }
+
+        [DataMember]
+        public string SUBFAMILY { get; set; }
+
+        [DataMember]
+        public string TEAMLEADER { get; set; }
+
+        [DataMember]
+        public string BCCMailAddress { get; set; }
+
+        [DataMember]
+        public string CCMailAddress { get; set; }
+
+        [DataMember]
+        public string ZONE { get; set; }
+
+        [DataMember]
+        public string DEALERCODE { get; set; }
+
+        [DataMember]
+        public string REGION { get; set; }
+
+        [DataMember]
+        public string CTERMCODE { get; set; }
+
+        [DataMember]
+        public string nPurchaseRate { get; set; }
+
+        [DataMember]
+        public string CSEGMENT { get; set; }
+
+        [DataMember]
+        public string SUBCODE { get; set; }
+
+        [DataMember]
+        public string CODE { get; set; }
+
+        [DataMember]
+        public string OOWNNAME1 { get; set; }
+
+        [DataMember]
+        public string cCutOffTime { get; set; }
+
+        [DataMember]
+        public string cOnlyLedgerBalance { get; set; }
+
+        [DataMember]
+        public string nCutOffRate { get; set; }
+
+        [DataMember]
+        public string CINTERNALCODE { get; set; }
+
+        [DataMember]
+        public string dEndDate { get; set; }
+
+        [DataMember]
+        public string CCLIENT1 { get; set; }
+
+        [DataMember]
+        public string GROUPCODE { get; set; }
+
+        [DataMember]
+        public string dRecordDate { get; set; }
+
+        [DataMember]
+        public string FICLOSINGBALANCE { get; set; }
+
+        [DataMember]
+        public string NCOUNTER { get; set; }
+
+        [DataMember]
+        public string OWNACNAME { get; set; }
+
+        [DataMember]
+        public string SRNO { get; set; }
+
+        [DataMember]
+        public string State { get; set; }
+
+        [DataMember]
+        public string StockExchange { get; set; }
+
+        [DataMember]
+        public string nBlockPercentage { get; set; }
+    }
+}

@@ -1,0 +1,61 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getExchangemaster
+    {
+        [DataMember]
+        public string CODE { get; set; }
+
+        [DataMember]
+        public string OPERATION { get; set; }
+
+        [DataMember]
+        public string CSEGMENTPERMITTED { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string SEBINO { get; set; }
+
+        [DataMember]
+        public string EXCHANGE { get; set; }
+
+        [DataMember]
+        public string FileDirectry { get; set; }
+
+        [DataMember]
+        public string NPREFERENCE { get; set; }
+
+        [DataMember]
+        public string SegmentType { get; set; }
+
+        [DataMember]
+        public string WAPOPERATION { get; set; }
+
+        [DataMember]
+        public string CEXCHANGE { get; set; }
+
+        [DataMember]
+        public string CEXCHANGECODE { get; set; }
+
+        [DataMember]
+        public string CTCLCD { get; set; }
+
+        [DataMember]
+        public string EXCDES { get; set; }
+
+        [DataMember]
+        public string EXCHCODE { get; set; }
+
+        [DataMember]
+        public string NEXCHCD { get; set; }
+
+        [DataMember]
+        public string _nexchcode { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getFIIXLSClientDetail
+    {
+        [DataMember]
+        public string TOSEND { get; set; }
+
+        [DataMember]
+        public string CLIENTCODE { get; set; }
+    }
+}

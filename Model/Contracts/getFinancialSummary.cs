@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getFinancialSummary
+    {
+        [DataMember]
+        public string ACCTNAME { get; set; }
+
+        [DataMember]
+        public string CODE { get; set; }
+    }
+}

@@ -1,0 +1,22 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getHolidayMaster
+    {
+        [DataMember]
+        public string HolidayDate { get; set; }
+
+        [DataMember]
+        public string NROWNUMBER { get; set; }
+
+        [DataMember]
+        public string HolidayDescription { get; set; }
+
+        [DataMember]
+        public string HolidayMarket { get; set; }
+    }
+}

@@ -1,0 +1,40 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getNBFCpoaslipParam
+    {
+        [DataMember]
+        public string icclientcode { get; set; }
+
+        [DataMember]
+        public string icdepository { get; set; }
+
+        [DataMember]
+        public string icfirmnumber { get; set; }
+
+        [DataMember]
+        public string icuact { get; set; }
+
+        [DataMember]
+        public string inbooknumber { get; set; }
+
+        [DataMember]
+        public string inendchqnumber { get; set; }
+
+        [DataMember]
+        public string inentriesallowed { get; set; }
+
+        [DataMember]
+        public string infinancialyear { get; set; }
+
+        [DataMember]
+        public string instartchqnumber { get; set; }
+
+        [DataMember]
+        public string intotalpages { get; set; }
+    }
+}

@@ -1,0 +1,46 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getOTRLdSC
+    {
+        [DataMember]
+        public string NSTATE { get; set; }
+
+        [DataMember]
+        public string CBUYSELL { get; set; }
+
+        [DataMember]
+        public string CSERIES { get; set; }
+
+        [DataMember]
+        public string CSYMBOL { get; set; }
+
+        [DataMember]
+        public string NCONTRACT { get; set; }
+
+        [DataMember]
+        public string NTOTALVLAUE { get; set; }
+
+        [DataMember]
+        public string NSETTLE { get; set; }
+
+        [DataMember]
+        public string CCUSTCODE { get; set; }
+
+        [DataMember]
+        public string CPARTCODE { get; set; }
+
+        [DataMember]
+        public string CRECTYPE { get; set; }
+
+        [DataMember]
+        public string CST { get; set; }
+
+        [DataMember]
+        public string NQUANTITY { get; set; }
+    }
+}

@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getPaymentDeterminationSearch
+    {
+        [DataMember]
+        public string BankName { get; set; }
+
+        [DataMember]
+        public string BankCode { get; set; }
+
+        [DataMember]
+        public string BranchCode { get; set; }
+    }
+}

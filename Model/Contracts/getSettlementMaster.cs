@@ -1,0 +1,112 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class getSettlementMaster
+    {
+        [DataMember]
+        public string GROUPCODE { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string EXCHCODE { get; set; }
+
+        [DataMember]
+        public string VALLAN { get; set; }
+
+        [DataMember]
+        public string OPERATION { get; set; }
+
+        [DataMember]
+        public string GROUPNAME { get; set; }
+
+        [DataMember]
+        public string OP_DATE { get; set; }
+
+        [DataMember]
+        public string SEGMENTPERMITTED { get; set; }
+
+        [DataMember]
+        public string PAYOUT_DATE_S { get; set; }
+
+        [DataMember]
+        public string REDMFILE { get; set; }
+
+        [DataMember]
+        public string EXCHGRPVal { get; set; }
+
+        [DataMember]
+        public string MUTFILE { get; set; }
+
+        [DataMember]
+        public string WAPOPERATION { get; set; }
+
+        [DataMember]
+        public string CL_DATE { get; set; }
+
+        [DataMember]
+        public string EXCHGRPValSelectedDetails { get; set; }
+
+        [DataMember]
+        public string ClearingExchange { get; set; }
+
+        [DataMember]
+        public string ClearingBooktypecode { get; set; }
+
+        [DataMember]
+        public string PAYIN_DATE_F { get; set; }
+
+        [DataMember]
+        public string SERIES { get; set; }
+
+        [DataMember]
+        public string ClearingBooktype { get; set; }
+
+        [DataMember]
+        public string Clearvallan { get; set; }
+
+        [DataMember]
+        public string DELTAADD { get; set; }
+
+        [DataMember]
+        public string DELTASUB { get; set; }
+
+        [DataMember]
+        public string LONG { get; set; }
+
+        [DataMember]
+        public string NSEGMENT { get; set; }
+
+        [DataMember]
+        public string PAYIN_DATE_S { get; set; }
+
+        [DataMember]
+        public string PAYOUT_DATE_F { get; set; }
+
+        [DataMember]
+        public string SELECTCLDATE { get; set; }
+
+        [DataMember]
+        public string SELECTOPDATE { get; set; }
+
+        [DataMember]
+        public string SETASDEFAULT { get; set; }
+
+        [DataMember]
+        public string SETTLEVALLAN { get; set; }
+
+        [DataMember]
+        public string SHORT { get; set; }
+
+        [DataMember]
+        public string ErrorFlag { get; set; }
+
+        [DataMember]
+        public string _EXCHGRPVal { get; set; }
+    }
+}

@@ -1,0 +1,67 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modABMSCIPayReq
+    {
+        [DataMember]
+        public string FirmBank { get; set; }
+
+        [DataMember]
+        public string PaymentMode { get; set; }
+
+        [DataMember]
+        public string ReceivedAmt { get; set; }
+
+        [DataMember]
+        public string BankAccNumber { get; set; }
+
+        [DataMember]
+        public string BankCode { get; set; }
+
+        [DataMember]
+        public string BankName { get; set; }
+
+        [DataMember]
+        public string ClientCode { get; set; }
+
+        [DataMember]
+        public string AccountNo { get; set; }
+
+        [DataMember]
+        public string BankcdAcNo { get; set; }
+
+        [DataMember]
+        public string ClearBalance { get; set; }
+
+        [DataMember]
+        public string LedgerBal { get; set; }
+
+        [DataMember]
+        public string MaxPayout { get; set; }
+
+        [DataMember]
+        public string ProductCode { get; set; }
+
+        [DataMember]
+        public string cIfsccode { get; set; }
+
+        [DataMember]
+        public string ClientName { get; set; }
+
+        [DataMember]
+        public string ProductDesc { get; set; }
+
+        [DataMember]
+        public string RequestProcessed { get; set; }
+
+        [DataMember]
+        public string TokenNo { get; set; }
+
+        [DataMember]
+        public string IntraDay { get; set; }
+    }
+}

@@ -1,0 +1,154 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modCMSBank
+    {
+        [DataMember]
+        public string DIDEARECOMMENDDATE { get; set; }
+
+        [DataMember]
+        public string CSCRIPCODE { get; set; }
+
+        [DataMember]
+        public string DIDEAVALIDUPTODATE { get; set; }
+
+        [DataMember]
+        public string CBUYSELL { get; set; }
+
+        [DataMember]
+        public string CREMARK { get; set; }
+
+        [DataMember]
+        public string NENDENTRYPRICE { get; set; }
+
+        [DataMember]
+        public string NRETURNPER { get; set; }
+
+        [DataMember]
+        public string NSTARTENTRYPRICE { get; set; }
+
+        [DataMember]
+        public string NTARGETPRICE { get; set; }
+
+        [DataMember]
+        public string CDOCUMENTPATH { get; set; }
+
+        [DataMember]
+        public string CIDEATYPE { get; set; }
+
+        [DataMember]
+        public string COPTIONTYPE { get; set; }
+
+        [DataMember]
+        public string NSTRIKEPRICE { get; set; }
+
+        [DataMember]
+        public string cClientcode { get; set; }
+
+        [DataMember]
+        public string dPlanStart { get; set; }
+
+        [DataMember]
+        public string CCALLTYPE { get; set; }
+
+        [DataMember]
+        public string CCIRCULARID { get; set; }
+
+        [DataMember]
+        public string CDOCUMENTDESCRIPTION { get; set; }
+
+        [DataMember]
+        public string DDOCUMENTDT { get; set; }
+
+        [DataMember]
+        public string IsImage { get; set; }
+
+        [DataMember]
+        public string cClientState { get; set; }
+
+        [DataMember]
+        public string cServiceState { get; set; }
+
+        [DataMember]
+        public string dExpiry { get; set; }
+
+        [DataMember]
+        public string dPlanEnd { get; set; }
+
+        [DataMember]
+        public string nUpfrontBrok { get; set; }
+
+        [DataMember]
+        public string CDOCFOR { get; set; }
+
+        [DataMember]
+        public string CRESEARCHID { get; set; }
+
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string cbanktype { get; set; }
+
+        [DataMember]
+        public string ccmsbankcode { get; set; }
+
+        [DataMember]
+        public string ncmstype { get; set; }
+
+        [DataMember]
+        public string BDOCUMENT { get; set; }
+
+        [DataMember]
+        public string CFILEEXTENTION { get; set; }
+
+        [DataMember]
+        public string nRownumber { get; set; }
+
+        [DataMember]
+        public string BranchCode { get; set; }
+
+        [DataMember]
+        public string CRESEARCHFILE { get; set; }
+
+        [DataMember]
+        public string IncomeAc { get; set; }
+
+        [DataMember]
+        public string JVNarr1 { get; set; }
+
+        [DataMember]
+        public string JVNarr2 { get; set; }
+
+        [DataMember]
+        public string JVNarr3 { get; set; }
+
+        [DataMember]
+        public string JVNarr4 { get; set; }
+
+        [DataMember]
+        public string JVSearies { get; set; }
+
+        [DataMember]
+        public string cClientname { get; set; }
+
+        [DataMember]
+        public string tcCgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcIgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcSgstoffsetaccount { get; set; }
+
+        [DataMember]
+        public string tcUgstoffsetaccount { get; set; }
+    }
+}

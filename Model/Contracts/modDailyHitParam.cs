@@ -1,0 +1,31 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modDailyHitParam
+    {
+        [DataMember]
+        public string tcFiredfrom { get; set; }
+
+        [DataMember]
+        public string tcMenuoption { get; set; }
+
+        [DataMember]
+        public string tcOperatorname { get; set; }
+
+        [DataMember]
+        public string tdDailendhitdate { get; set; }
+
+        [DataMember]
+        public string tdDailstarthitdate { get; set; }
+
+        [DataMember]
+        public string tnEntiremenu { get; set; }
+
+        [DataMember]
+        public string tnEntireoperator { get; set; }
+    }
+}

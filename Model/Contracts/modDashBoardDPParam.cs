@@ -1,0 +1,31 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modDashBoardDPParam
+    {
+        [DataMember]
+        public string cBoid { get; set; }
+
+        [DataMember]
+        public string cDPNumber { get; set; }
+
+        [DataMember]
+        public string nFirmNumber { get; set; }
+
+        [DataMember]
+        public string cFinancialYear { get; set; }
+
+        [DataMember]
+        public string dEndDate { get; set; }
+
+        [DataMember]
+        public string dStartDate { get; set; }
+
+        [DataMember]
+        public string cBoidMultiple { get; set; }
+    }
+}

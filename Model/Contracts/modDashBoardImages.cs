@@ -1,0 +1,25 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modDashBoardImages
+    {
+        [DataMember]
+        public string cFileName { get; set; }
+
+        [DataMember]
+        public string ImageByte { get; set; }
+
+        [DataMember]
+        public string cClientCode { get; set; }
+
+        [DataMember]
+        public string cFileUrl { get; set; }
+
+        [DataMember]
+        public string dFileDate { get; set; }
+    }
+}

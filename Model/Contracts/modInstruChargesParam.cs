@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modInstruChargesParam
+    {
+        [DataMember]
+        public string CHARGECODE { get; set; }
+
+        [DataMember]
+        public string cExchcode { get; set; }
+
+        [DataMember]
+        public string cIntstrumentType { get; set; }
+
+        [DataMember]
+        public string dEndDate { get; set; }
+
+        [DataMember]
+        public string dStartDate { get; set; }
+
+        [DataMember]
+        public string nPercentage { get; set; }
+    }
+}

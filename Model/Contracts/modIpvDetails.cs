@@ -1,0 +1,70 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modIpvDetails
+    {
+        [DataMember]
+        public string IsModified { get; set; }
+
+        [DataMember]
+        public string cClientCode { get; set; }
+
+        [DataMember]
+        public string cImageFileType { get; set; }
+
+        [DataMember]
+        public string cCheckerIpAddress { get; set; }
+
+        [DataMember]
+        public string cCheckerName { get; set; }
+
+        [DataMember]
+        public string cClientImageFileName { get; set; }
+
+        [DataMember]
+        public string cDocumentType { get; set; }
+
+        [DataMember]
+        public string cMobile { get; set; }
+
+        [DataMember]
+        public string cQuestions { get; set; }
+
+        [DataMember]
+        public string cUploadedDocFileName { get; set; }
+
+        [DataMember]
+        public string cVideoUrl { get; set; }
+
+        [DataMember]
+        public string dCheckerDate { get; set; }
+
+        [DataMember]
+        public string dDateofReceipt { get; set; }
+
+        [DataMember]
+        public string pClientImage { get; set; }
+
+        [DataMember]
+        public string pUploadPanCopy { get; set; }
+
+        [DataMember]
+        public string pUploadPanFileName { get; set; }
+
+        [DataMember]
+        public string pUploadProofCopy { get; set; }
+
+        [DataMember]
+        public string pUploadProofFileName { get; set; }
+
+        [DataMember]
+        public string pUploadedDoc { get; set; }
+
+        [DataMember]
+        public string pVedioClip { get; set; }
+    }
+}

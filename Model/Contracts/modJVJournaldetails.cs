@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modJVJournaldetails
+    {
+        [DataMember]
+        public string CJVNUMBER { get; set; }
+
+        [DataMember]
+        public string NSETTLEMENT { get; set; }
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modOdionVarMarginParam
+    {
+        [DataMember]
+        public string icgroupcode { get; set; }
+
+        [DataMember]
+        public string invarmargin { get; set; }
+    }
+}

@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modOpeningStock
+    {
+        [DataMember]
+        public string CSCRIPCODE { get; set; }
+
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
+
+        [DataMember]
+        public string DOPDATE { get; set; }
+
+        [DataMember]
+        public string NQUANTITY { get; set; }
+
+        [DataMember]
+        public string NTRANSACTION { get; set; }
+
+        [DataMember]
+        public string NVALUATION { get; set; }
+    }
+}

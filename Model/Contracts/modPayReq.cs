@@ -1,0 +1,40 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modPayReq
+    {
+        [DataMember]
+        public string ClientCode { get; set; }
+
+        [DataMember]
+        public string Token { get; set; }
+
+        [DataMember]
+        public string nSource { get; set; }
+
+        [DataMember]
+        public string BankAccNumber { get; set; }
+
+        [DataMember]
+        public string BankCode { get; set; }
+
+        [DataMember]
+        public string FirmBank { get; set; }
+
+        [DataMember]
+        public string NIntraDay { get; set; }
+
+        [DataMember]
+        public string PaymentMode { get; set; }
+
+        [DataMember]
+        public string ReceivedAmt { get; set; }
+
+        [DataMember]
+        public string cIfsccode { get; set; }
+    }
+}

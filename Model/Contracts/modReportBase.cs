@@ -1,0 +1,22 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modReportBase
+    {
+        [DataMember]
+        public string cClientcode { get; set; }
+
+        [DataMember]
+        public string CPRODUCTFILTER { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string nAngleselection { get; set; }
+    }
+}

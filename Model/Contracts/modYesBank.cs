@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modYesBank
+    {
+        [DataMember]
+        public string CCHEQUENO { get; set; }
+
+        [DataMember]
+        public string DDEPOSITDATE { get; set; }
+
+        [DataMember]
+        public string ImageName { get; set; }
+
+        [DataMember]
+        public string CACCOUNTNUMBER { get; set; }
+
+        [DataMember]
+        public string CDRAWEEBANK { get; set; }
+
+        [DataMember]
+        public string NINSTRUMENTAMOUNT { get; set; }
+
+        [DataMember]
+        public string image { get; set; }
+
+        [DataMember]
+        public string CLOCATIONNAME { get; set; }
+    }
+}

@@ -1,0 +1,67 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class rmscatlookup
+    {
+        [DataMember]
+        public string Cincentivetype { get; set; }
+
+        [DataMember]
+        public string ENDRS { get; set; }
+
+        [DataMember]
+        public string Naccountopen { get; set; }
+
+        [DataMember]
+        public string Naccountopencross { get; set; }
+
+        [DataMember]
+        public string Nincentiverate { get; set; }
+
+        [DataMember]
+        public string STARTS { get; set; }
+
+        [DataMember]
+        public string cClientCode { get; set; }
+
+        [DataMember]
+        public string userstate { get; set; }
+
+        [DataMember]
+        public string image { get; set; }
+
+        [DataMember]
+        public string tcoptname { get; set; }
+
+        [DataMember]
+        public string CALLLEVELCATEGORY { get; set; }
+
+        [DataMember]
+        public string CPRODUCTDESCRIPTION { get; set; }
+
+        [DataMember]
+        public string CUCCCATEGORY { get; set; }
+
+        [DataMember]
+        public string CUSERLEVELCATEGORY { get; set; }
+
+        [DataMember]
+        public string NCOMBINEDLIMIT { get; set; }
+
+        [DataMember]
+        public string NEXPOSURELIMIT { get; set; }
+
+        [DataMember]
+        public string NGROSSEXPOSUREDERLIMIT { get; set; }
+
+        [DataMember]
+        public string NPRODUCTCODE { get; set; }
+
+        [DataMember]
+        public string NTURNOVERLIMIT { get; set; }
+    }
+}

@@ -1,0 +1,15 @@
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    /// <summary>A zipped payload as the services send it: the file name (or "01~" and a message) and its bytes.</summary>
+    [DataContract]
+    public class clsZipFile
+    {
+        [DataMember]
+        public string ZipName { get; set; }
+
+        [DataMember]
+        public byte[] ZipStream { get; set; }
+    }
+}
