@@ -8,16 +8,16 @@ namespace Model
     public class ActualSettlementReportParam
     {
         [DataMember]
-        public string DTRANDATE { get; set; }
+        public DateTime DTRANDATE { get; set; }
 
         [DataMember]
-        public string NTEMPDEPOSITEEXCHANGE { get; set; }
+        public double NTEMPDEPOSITEEXCHANGE { get; set; }
 
         [DataMember]
-        public string NTEMPDEPOSITEFUND { get; set; }
+        public double NTEMPDEPOSITEFUND { get; set; }
 
         [DataMember]
-        public string DMARKETDATE { get; set; }
+        public DateTime DMARKETDATE { get; set; }
 
         [DataMember]
         public string NTOTAL1 { get; set; }

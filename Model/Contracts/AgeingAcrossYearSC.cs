@@ -17,31 +17,31 @@ namespace Model
         public string ClientName { get; set; }
 
         [DataMember]
-        public string Inactive { get; set; }
+        public double Inactive { get; set; }
 
         [DataMember]
         public string BranchCode { get; set; }
 
         [DataMember]
-        public string Currbalance { get; set; }
+        public double Currbalance { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr1 { get; set; }
+        public double Netfinaldrcr1 { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr2 { get; set; }
+        public double Netfinaldrcr2 { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr3 { get; set; }
+        public double Netfinaldrcr3 { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr4 { get; set; }
+        public double Netfinaldrcr4 { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr5 { get; set; }
+        public double Netfinaldrcr5 { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr6 { get; set; }
+        public double Netfinaldrcr6 { get; set; }
 
         [DataMember]
         public string SMSMessage { get; set; }
@@ -56,22 +56,22 @@ namespace Model
         public string IntroducerCode { get; set; }
 
         [DataMember]
-        public string Netonlydrcr1 { get; set; }
+        public double Netonlydrcr1 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr2 { get; set; }
+        public double Netonlydrcr2 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr3 { get; set; }
+        public double Netonlydrcr3 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr4 { get; set; }
+        public double Netonlydrcr4 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr5 { get; set; }
+        public double Netonlydrcr5 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr6 { get; set; }
+        public double Netonlydrcr6 { get; set; }
 
         [DataMember]
         public string RelationshipCode { get; set; }
@@ -146,69 +146,69 @@ namespace Model
         public string Cteammanagername { get; set; }
 
         [DataMember]
-        public string AcOpeningDate { get; set; }
+        public DateTime AcOpeningDate { get; set; }
 
         [DataMember]
-        public string BenStockValue { get; set; }
+        public double BenStockValue { get; set; }
 
         [DataMember]
         public string CEMAILADDRESS { get; set; }
 
         [DataMember]
-        public string CollateralValue { get; set; }
+        public double CollateralValue { get; set; }
 
         [DataMember]
-        public string Difference { get; set; }
+        public double Difference { get; set; }
 
         [DataMember]
-        public string MarginStockValue { get; set; }
+        public double MarginStockValue { get; set; }
 
         [DataMember]
-        public string POAStockValue { get; set; }
+        public double POAStockValue { get; set; }
 
         [DataMember]
         public string SendSMS { get; set; }
 
         [DataMember]
-        public string TotalStockValue { get; set; }
+        public double TotalStockValue { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr10 { get; set; }
+        public double Netfinaldrcr10 { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr11 { get; set; }
+        public double Netfinaldrcr11 { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr12 { get; set; }
+        public double Netfinaldrcr12 { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr7 { get; set; }
+        public double Netfinaldrcr7 { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr8 { get; set; }
+        public double Netfinaldrcr8 { get; set; }
 
         [DataMember]
-        public string Netfinaldrcr9 { get; set; }
+        public double Netfinaldrcr9 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr10 { get; set; }
+        public double Netonlydrcr10 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr11 { get; set; }
+        public double Netonlydrcr11 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr12 { get; set; }
+        public double Netonlydrcr12 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr7 { get; set; }
+        public double Netonlydrcr7 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr8 { get; set; }
+        public double Netonlydrcr8 { get; set; }
 
         [DataMember]
-        public string Netonlydrcr9 { get; set; }
+        public double Netonlydrcr9 { get; set; }
     }
 }

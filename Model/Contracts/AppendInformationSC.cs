@@ -20,10 +20,10 @@ namespace Model
         public string CENDFY { get; set; }
 
         [DataMember]
-        public string ISLOGOUPDATED { get; set; }
+        public bool ISLOGOUPDATED { get; set; }
 
         [DataMember]
-        public string NCLIENTLEVEL { get; set; }
+        public int NCLIENTLEVEL { get; set; }
 
         [DataMember]
         public string CBACKUPREMINDER { get; set; }
@@ -59,6 +59,6 @@ namespace Model
         public string CTELENUMBER { get; set; }
 
         [DataMember]
-        public string NCOMMODITY { get; set; }
+        public int NCOMMODITY { get; set; }
     }
 }

@@ -8,9 +8,9 @@ namespace Model
     public class ArbitrageSummEntity
     {
         [DataMember]
-        public string NFINALPROLOSS { get; set; }
+        public decimal NFINALPROLOSS { get; set; }
 
         [DataMember]
-        public string NTOTALAMOUNT { get; set; }
+        public decimal NTOTALAMOUNT { get; set; }
     }
 }

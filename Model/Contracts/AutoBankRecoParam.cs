@@ -8,27 +8,27 @@ namespace Model
     public class AutoBankRecoParam
     {
         [DataMember]
-        public string includeDateChk { get; set; }
+        public bool includeDateChk { get; set; }
 
         [DataMember]
-        public string recChkFlag { get; set; }
+        public bool recChkFlag { get; set; }
 
         [DataMember]
         public string BankName { get; set; }
 
         [DataMember]
-        public string IgnoreCheck { get; set; }
+        public bool IgnoreCheck { get; set; }
 
         [DataMember]
-        public string IncludeReferenceCheck { get; set; }
+        public int IncludeReferenceCheck { get; set; }
 
         [DataMember]
-        public string bankRecoDate { get; set; }
+        public DateTime bankRecoDate { get; set; }
 
         [DataMember]
         public string cashBankCode { get; set; }
 
         [DataMember]
-        public string tnIgnorechqplusrecamount { get; set; }
+        public int tnIgnorechqplusrecamount { get; set; }
     }
 }

@@ -8,25 +8,25 @@ namespace Model
     public class AutoBankReconcilation
     {
         [DataMember]
-        public string nCreditamt { get; set; }
+        public double nCreditamt { get; set; }
 
         [DataMember]
-        public string nDebitamt { get; set; }
+        public decimal nDebitamt { get; set; }
 
         [DataMember]
-        public string nEntrynumber { get; set; }
+        public double nEntrynumber { get; set; }
 
         [DataMember]
-        public string isSelected { get; set; }
+        public bool isSelected { get; set; }
 
         [DataMember]
         public string rowData { get; set; }
 
         [DataMember]
-        public string isEnabled { get; set; }
+        public bool isEnabled { get; set; }
 
         [DataMember]
-        public string nBankreco { get; set; }
+        public double nBankreco { get; set; }
 
         [DataMember]
         public string transactionDate { get; set; }
@@ -38,7 +38,7 @@ namespace Model
         public string rowStatus { get; set; }
 
         [DataMember]
-        public string RecordModified { get; set; }
+        public bool RecordModified { get; set; }
 
         [DataMember]
         public string chequeNumber { get; set; }

@@ -8,25 +8,25 @@ namespace Model
     public class AutoBankStatement
     {
         [DataMember]
-        public string nEntrynumber { get; set; }
+        public double nEntrynumber { get; set; }
 
         [DataMember]
         public string cVouchernumber { get; set; }
 
         [DataMember]
-        public string isSelected { get; set; }
+        public bool isSelected { get; set; }
 
         [DataMember]
-        public string nCreditamount { get; set; }
+        public double nCreditamount { get; set; }
 
         [DataMember]
-        public string nDebitamount { get; set; }
+        public decimal nDebitamount { get; set; }
 
         [DataMember]
         public string transactionDate { get; set; }
 
         [DataMember]
-        public string nBankreco { get; set; }
+        public double nBankreco { get; set; }
 
         [DataMember]
         public string rowStatus { get; set; }
@@ -35,13 +35,13 @@ namespace Model
         public string cChequeno { get; set; }
 
         [DataMember]
-        public string RecordModified { get; set; }
+        public bool RecordModified { get; set; }
 
         [DataMember]
         public string rowData { get; set; }
 
         [DataMember]
-        public string isEnabled { get; set; }
+        public bool isEnabled { get; set; }
 
         [DataMember]
         public string nOldBankreco { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class AutoBeneficiaryEntity
     {
         [DataMember]
-        public string PERMITQTY { get; set; }
+        public double PERMITQTY { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }
@@ -23,9 +23,9 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string NSETTLEMENT { get; set; }
+        public ulong NSETTLEMENT { get; set; }
     }
 }

@@ -8,6 +8,6 @@ namespace Model
     public class AutoBookTypeTransfer
     {
         [DataMember]
-        public string NFINALQTY { get; set; }
+        public int NFINALQTY { get; set; }
     }
 }

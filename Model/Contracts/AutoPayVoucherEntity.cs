@@ -8,6 +8,6 @@ namespace Model
     public class AutoPayVoucherEntity
     {
         [DataMember]
-        public string chkSettSel { get; set; }
+        public int chkSettSel { get; set; }
     }
 }

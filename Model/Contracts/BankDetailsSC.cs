@@ -8,10 +8,10 @@ namespace Model
     public class BankDetailsSC
     {
         [DataMember]
-        public string Cdefault { get; set; }
+        public bool Cdefault { get; set; }
 
         [DataMember]
-        public string Ntrannumber { get; set; }
+        public int Ntrannumber { get; set; }
 
         [DataMember]
         public string Cpoagiven { get; set; }
@@ -57,5 +57,8 @@ namespace Model
 
         [DataMember]
         public string cMaskedbankactno { get; set; }
+
+        [DataMember]
+        public string Cifsccode { get; set; }
     }
 }

@@ -14,7 +14,7 @@ namespace Model
         public string OOWNCODE { get; set; }
 
         [DataMember]
-        public string tnMissingtransfer { get; set; }
+        public int tnMissingtransfer { get; set; }
 
         [DataMember]
         public string CSERIESCODE { get; set; }
@@ -23,7 +23,7 @@ namespace Model
         public string FIBSACCT { get; set; }
 
         [DataMember]
-        public string NIGNORETHIRDPARTY { get; set; }
+        public int NIGNORETHIRDPARTY { get; set; }
 
         [DataMember]
         public string lcMainFileName { get; set; }
@@ -44,15 +44,15 @@ namespace Model
         public string tcReverseline4 { get; set; }
 
         [DataMember]
-        public string tnAccountnumberpluscode { get; set; }
+        public int tnAccountnumberpluscode { get; set; }
 
         [DataMember]
-        public string tnPurpose { get; set; }
+        public int tnPurpose { get; set; }
 
         [DataMember]
-        public string tnUsebackofficecode { get; set; }
+        public int tnUsebackofficecode { get; set; }
 
         [DataMember]
-        public string tnUsebanknarration { get; set; }
+        public int tnUsebanknarration { get; set; }
     }
 }

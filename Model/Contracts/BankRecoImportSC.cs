@@ -17,7 +17,7 @@ namespace Model
         public string CFILENAME { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }
@@ -29,13 +29,13 @@ namespace Model
         public string CSOURCEBANK { get; set; }
 
         [DataMember]
-        public string DBANKRECOIMPORTDATE { get; set; }
+        public DateTime DBANKRECOIMPORTDATE { get; set; }
 
         [DataMember]
         public string NEWFILENAME { get; set; }
 
         [DataMember]
-        public string IsFileExists { get; set; }
+        public bool IsFileExists { get; set; }
 
         [DataMember]
         public string tcOrignalfilename { get; set; }
@@ -47,7 +47,7 @@ namespace Model
         public string CERROR { get; set; }
 
         [DataMember]
-        public string CMSFlag { get; set; }
+        public bool CMSFlag { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }

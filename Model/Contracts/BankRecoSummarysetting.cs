@@ -8,7 +8,7 @@ namespace Model
     public class BankRecoSummarysetting
     {
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
         public string cboselection { get; set; }
@@ -26,57 +26,57 @@ namespace Model
         public string firmselection { get; set; }
 
         [DataMember]
-        public string nBentoPooldt { get; set; }
+        public bool nBentoPooldt { get; set; }
 
         [DataMember]
-        public string nDaytodayPled { get; set; }
+        public bool nDaytodayPled { get; set; }
 
         [DataMember]
-        public string nIncCash { get; set; }
+        public bool nIncCash { get; set; }
 
         [DataMember]
-        public string nIncClin { get; set; }
+        public bool nIncClin { get; set; }
 
         [DataMember]
-        public string nexcludecustodian { get; set; }
+        public bool nexcludecustodian { get; set; }
 
         [DataMember]
-        public string nexcludeproclients { get; set; }
+        public bool nexcludeproclients { get; set; }
 
         [DataMember]
-        public string nimportedbankbal { get; set; }
+        public bool nimportedbankbal { get; set; }
 
         [DataMember]
-        public string nincludecashvarmargin { get; set; }
+        public bool nincludecashvarmargin { get; set; }
 
         [DataMember]
-        public string nincludeexas { get; set; }
+        public bool nincludeexas { get; set; }
 
         [DataMember]
-        public string nincludemarginacc { get; set; }
+        public bool nincludemarginacc { get; set; }
 
         [DataMember]
-        public string nmg13var { get; set; }
+        public bool nmg13var { get; set; }
 
         [DataMember]
-        public string tcAllocationasperCCFile { get; set; }
+        public bool tcAllocationasperCCFile { get; set; }
 
         [DataMember]
-        public string tcAutoPropFundAlloc { get; set; }
+        public bool tcAutoPropFundAlloc { get; set; }
 
         [DataMember]
-        public string tcBodallocation { get; set; }
+        public bool tcBodallocation { get; set; }
 
         [DataMember]
-        public string tcCashinclMarg { get; set; }
+        public bool tcCashinclMarg { get; set; }
 
         [DataMember]
-        public string tcIgSubbrok { get; set; }
+        public bool tcIgSubbrok { get; set; }
 
         [DataMember]
-        public string tcUseAgrNo { get; set; }
+        public bool tcUseAgrNo { get; set; }
 
         [DataMember]
-        public string tcViewOnlyAlloc { get; set; }
+        public bool tcViewOnlyAlloc { get; set; }
     }
 }

@@ -8,9 +8,9 @@ namespace Model
     public class BankRecoVoucherDateRequestSC
     {
         [DataMember]
-        public string TransDateFrom { get; set; }
+        public DateTime TransDateFrom { get; set; }
 
         [DataMember]
-        public string TransDateTo { get; set; }
+        public DateTime TransDateTo { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class BankandDpOtherDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string cchequprintname { get; set; }
@@ -20,7 +20,7 @@ namespace Model
         public string Nsdpid { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string Cpayoutstatus { get; set; }

@@ -20,10 +20,10 @@ namespace Model
         public string Status { get; set; }
 
         [DataMember]
-        public string NFUNDTOTRF { get; set; }
+        public decimal NFUNDTOTRF { get; set; }
 
         [DataMember]
-        public string NFUNDTOWITHDRAW { get; set; }
+        public decimal NFUNDTOWITHDRAW { get; set; }
 
         [DataMember]
         public string dTranDate { get; set; }

@@ -7,9 +7,13 @@ namespace Model
     [DataContract]
     public enum BaseAction
     {
-        [EnumMember] Log,
-        [EnumMember] AttachmentListAdd,
-        [EnumMember] ExcelOutPut,
-        [EnumMember] OptHistory
+        [EnumMember]
+        Log,
+        [EnumMember]
+        AttachmentListAdd,
+        [EnumMember]
+        ExcelOutPut,
+        [EnumMember]
+        OptHistory
     }
 }

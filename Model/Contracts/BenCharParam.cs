@@ -47,43 +47,43 @@ namespace Model
         public string tcSpecialjv { get; set; }
 
         [DataMember]
-        public string tdEnddate { get; set; }
+        public DateTime tdEnddate { get; set; }
 
         [DataMember]
-        public string tdJournaldate { get; set; }
+        public DateTime tdJournaldate { get; set; }
 
         [DataMember]
-        public string tdMarketdate { get; set; }
+        public DateTime tdMarketdate { get; set; }
 
         [DataMember]
-        public string tdStartdate { get; set; }
+        public DateTime tdStartdate { get; set; }
 
         [DataMember]
-        public string tnActiveclients { get; set; }
+        public int tnActiveclients { get; set; }
 
         [DataMember]
-        public string tnBentopoolcharge { get; set; }
+        public double tnBentopoolcharge { get; set; }
 
         [DataMember]
-        public string tnBothside { get; set; }
+        public int tnBothside { get; set; }
 
         [DataMember]
-        public string tnExcludePOA { get; set; }
+        public int tnExcludePOA { get; set; }
 
         [DataMember]
-        public string tnInpercentage { get; set; }
+        public int tnInpercentage { get; set; }
 
         [DataMember]
-        public string tnIntercharge { get; set; }
+        public double tnIntercharge { get; set; }
 
         [DataMember]
-        public string tnOffmarket { get; set; }
+        public double tnOffmarket { get; set; }
 
         [DataMember]
-        public string tnPerscriponlyonce { get; set; }
+        public int tnPerscriponlyonce { get; set; }
 
         [DataMember]
-        public string tnSpecialvallan { get; set; }
+        public int tnSpecialvallan { get; set; }
 
         [DataMember]
         public string tcCgstoffsetaccount { get; set; }
@@ -113,12 +113,12 @@ namespace Model
         public string tcUgstoffsetaccount { get; set; }
 
         [DataMember]
-        public string tnApplygst { get; set; }
+        public int tnApplygst { get; set; }
 
         [DataMember]
-        public string tnChargetype { get; set; }
+        public double tnChargetype { get; set; }
 
         [DataMember]
-        public string tnPickupMastersetting { get; set; }
+        public int tnPickupMastersetting { get; set; }
     }
 }

@@ -8,10 +8,10 @@ namespace Model
     public class BenToClientSC
     {
         [DataMember]
-        public string PERMITQTY { get; set; }
+        public double PERMITQTY { get; set; }
 
         [DataMember]
-        public string PERMITQTYORIG { get; set; }
+        public double PERMITQTYORIG { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }
@@ -35,7 +35,7 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string NNETQTY { get; set; }
+        public int NNETQTY { get; set; }
 
         [DataMember]
         public string QUANTITY { get; set; }
@@ -62,7 +62,7 @@ namespace Model
         public string NBUYBACKRATE { get; set; }
 
         [DataMember]
-        public string NSETTLEMENT { get; set; }
+        public int NSETTLEMENT { get; set; }
 
         [DataMember]
         public string NSTOCKHELD { get; set; }

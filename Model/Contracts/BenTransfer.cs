@@ -8,13 +8,13 @@ namespace Model
     public class BenTransfer
     {
         [DataMember]
-        public string QUANTITY { get; set; }
+        public double QUANTITY { get; set; }
 
         [DataMember]
         public string NMARKETRATE { get; set; }
 
         [DataMember]
-        public string NSTOCKPICKUP { get; set; }
+        public int NSTOCKPICKUP { get; set; }
 
         [DataMember]
         public string NVALFACTOR { get; set; }

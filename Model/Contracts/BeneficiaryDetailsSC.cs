@@ -14,9 +14,9 @@ namespace Model
         public string CTRANSUPLOADTYPE { get; set; }
 
         [DataMember]
-        public string DENDTRANDATE { get; set; }
+        public DateTime DENDTRANDATE { get; set; }
 
         [DataMember]
-        public string DSTARTTRANDATE { get; set; }
+        public DateTime DSTARTTRANDATE { get; set; }
     }
 }

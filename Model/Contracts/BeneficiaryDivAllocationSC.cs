@@ -17,13 +17,13 @@ namespace Model
         public string NRATEPERSHARE { get; set; }
 
         [DataMember]
-        public string JVNUMBER { get; set; }
+        public long JVNUMBER { get; set; }
 
         [DataMember]
-        public string NAMOUNTALLOCATE { get; set; }
+        public double NAMOUNTALLOCATE { get; set; }
 
         [DataMember]
-        public string NTOTALAMOUNT { get; set; }
+        public int NTOTALAMOUNT { get; set; }
 
         [DataMember]
         public string CEXCHCODE { get; set; }
@@ -44,10 +44,10 @@ namespace Model
         public string SERIESCODE { get; set; }
 
         [DataMember]
-        public string nAutogeneNarration { get; set; }
+        public int nAutogeneNarration { get; set; }
 
         [DataMember]
-        public string tdValiduptodt { get; set; }
+        public DateTime tdValiduptodt { get; set; }
 
         [DataMember]
         public string CBENDPCODE { get; set; }
@@ -89,7 +89,7 @@ namespace Model
         public string NQUANTITYSTATUS { get; set; }
 
         [DataMember]
-        public string nCorrelate { get; set; }
+        public int nCorrelate { get; set; }
 
         [DataMember]
         public string nMarkdebitqty { get; set; }
@@ -98,9 +98,9 @@ namespace Model
         public string nSelectedseries { get; set; }
 
         [DataMember]
-        public string tdEnddate { get; set; }
+        public DateTime tdEnddate { get; set; }
 
         [DataMember]
-        public string tdJvdate { get; set; }
+        public DateTime tdJvdate { get; set; }
     }
 }

@@ -32,15 +32,15 @@ namespace Model
         public string icsegment { get; set; }
 
         [DataMember]
-        public string incmaccount { get; set; }
+        public double incmaccount { get; set; }
 
         [DataMember]
-        public string innbfcapprovedscrips { get; set; }
+        public double innbfcapprovedscrips { get; set; }
 
         [DataMember]
-        public string inproductcode { get; set; }
+        public double inproductcode { get; set; }
 
         [DataMember]
-        public string inpledgeaccount { get; set; }
+        public double inpledgeaccount { get; set; }
     }
 }

@@ -17,13 +17,13 @@ namespace Model
         public string POAString { get; set; }
 
         [DataMember]
-        public string EntireExchange { get; set; }
+        public int EntireExchange { get; set; }
 
         [DataMember]
-        public string EntireDP { get; set; }
+        public int EntireDP { get; set; }
 
         [DataMember]
-        public string EntireClients { get; set; }
+        public int EntireClients { get; set; }
 
         [DataMember]
         public string DPCode { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string EndCode { get; set; }
 
         [DataMember]
-        public string EntireDate { get; set; }
+        public int EntireDate { get; set; }
 
         [DataMember]
         public string StartCode { get; set; }
@@ -41,22 +41,22 @@ namespace Model
         public string DPID { get; set; }
 
         [DataMember]
-        public string EntireCompanies { get; set; }
+        public int EntireCompanies { get; set; }
 
         [DataMember]
         public string ExchangeName { get; set; }
 
         [DataMember]
-        public string IlliquidDate { get; set; }
+        public DateTime IlliquidDate { get; set; }
 
         [DataMember]
-        public string MarketRateDate { get; set; }
+        public DateTime MarketRateDate { get; set; }
 
         [DataMember]
         public string POADate { get; set; }
 
         [DataMember]
-        public string ProductSelected { get; set; }
+        public int ProductSelected { get; set; }
 
         [DataMember]
         public string tcEndscripcode { get; set; }
@@ -68,13 +68,13 @@ namespace Model
         public string EndDate { get; set; }
 
         [DataMember]
-        public string IlliquidCriteria { get; set; }
+        public int IlliquidCriteria { get; set; }
 
         [DataMember]
-        public string LASClients { get; set; }
+        public int LASClients { get; set; }
 
         [DataMember]
-        public string LASValuations { get; set; }
+        public int LASValuations { get; set; }
 
         [DataMember]
         public string StartDate { get; set; }
@@ -83,7 +83,7 @@ namespace Model
         public string tnEntirescrips { get; set; }
 
         [DataMember]
-        public string tnSebimtfclients { get; set; }
+        public int tnSebimtfclients { get; set; }
 
         [DataMember]
         public string SendOptionTo { get; set; }
@@ -98,9 +98,9 @@ namespace Model
         public string ProductCode { get; set; }
 
         [DataMember]
-        public string ProductName { get; set; }
+        public int ProductName { get; set; }
 
         [DataMember]
-        public string OrderData { get; set; }
+        public int OrderData { get; set; }
     }
 }

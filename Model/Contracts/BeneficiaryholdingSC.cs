@@ -11,10 +11,10 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string DTRANUPTODATE { get; set; }
+        public DateTime DTRANUPTODATE { get; set; }
 
         [DataMember]
-        public string NSCRIPQTY { get; set; }
+        public int NSCRIPQTY { get; set; }
     }
 }
 
@@ -24,9 +24,9 @@ namespace Model
     public class beneficiaryholdingSC
     {
         [DataMember]
-        public string NFACTORVALUE { get; set; }
+        public decimal NFACTORVALUE { get; set; }
 
         [DataMember]
-        public string NMARKETVALUE { get; set; }
+        public decimal NMARKETVALUE { get; set; }
     }
 }

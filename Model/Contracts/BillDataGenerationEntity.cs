@@ -14,16 +14,16 @@ namespace Model
         public string RowStatus { get; set; }
 
         [DataMember]
-        public string SelectExchange { get; set; }
+        public bool SelectExchange { get; set; }
 
         [DataMember]
-        public string SubBrokDate { get; set; }
+        public DateTime SubBrokDate { get; set; }
 
         [DataMember]
         public string BookType { get; set; }
 
         [DataMember]
-        public string Settlement { get; set; }
+        public double Settlement { get; set; }
 
         [DataMember]
         public string GroupCode { get; set; }
@@ -38,34 +38,34 @@ namespace Model
         public string LevelCode4 { get; set; }
 
         [DataMember]
-        public string Number { get; set; }
+        public int Number { get; set; }
 
         [DataMember]
-        public string PostingEnable { get; set; }
+        public bool PostingEnable { get; set; }
 
         [DataMember]
-        public string PostingEnable1 { get; set; }
+        public bool PostingEnable1 { get; set; }
 
         [DataMember]
-        public string SubscriptionEnable1 { get; set; }
+        public bool SubscriptionEnable1 { get; set; }
 
         [DataMember]
-        public string EnableNewGuideLines { get; set; }
+        public bool EnableNewGuideLines { get; set; }
 
         [DataMember]
-        public string EnableRunCarryForBrok { get; set; }
+        public bool EnableRunCarryForBrok { get; set; }
 
         [DataMember]
-        public string EnableRunDelBrok { get; set; }
+        public bool EnableRunDelBrok { get; set; }
 
         [DataMember]
-        public string EnableRunMinBrok { get; set; }
+        public bool EnableRunMinBrok { get; set; }
 
         [DataMember]
-        public string EnableRunOneSideBrok { get; set; }
+        public bool EnableRunOneSideBrok { get; set; }
 
         [DataMember]
-        public string EnableRunOptWriteBrok { get; set; }
+        public bool EnableRunOptWriteBrok { get; set; }
 
         [DataMember]
         public string LevelName1 { get; set; }
@@ -83,10 +83,10 @@ namespace Model
         public string SeriesCode { get; set; }
 
         [DataMember]
-        public string SubscriptionDate { get; set; }
+        public DateTime SubscriptionDate { get; set; }
 
         [DataMember]
-        public string SubscriptionEnable { get; set; }
+        public bool SubscriptionEnable { get; set; }
 
         [DataMember]
         public string SubscriptionSeriesCode { get; set; }
@@ -95,7 +95,7 @@ namespace Model
         public string SubscriptionSeriesName { get; set; }
 
         [DataMember]
-        public string EnableBillDataOption { get; set; }
+        public bool EnableBillDataOption { get; set; }
 
         [DataMember]
         public string LevelCode1 { get; set; }
@@ -104,43 +104,43 @@ namespace Model
         public string SubscriptionCode { get; set; }
 
         [DataMember]
-        public string BillDataOption { get; set; }
+        public bool BillDataOption { get; set; }
 
         [DataMember]
-        public string FinPostingEnable { get; set; }
+        public bool FinPostingEnable { get; set; }
 
         [DataMember]
-        public string ProceeGlobalBillData { get; set; }
+        public bool ProceeGlobalBillData { get; set; }
 
         [DataMember]
-        public string RunMinBrok { get; set; }
+        public bool RunMinBrok { get; set; }
 
         [DataMember]
-        public string RunOneSideBrok { get; set; }
+        public bool RunOneSideBrok { get; set; }
 
         [DataMember]
         public string _ExchangeOperation { get; set; }
 
         [DataMember]
-        public string ApplyMarket { get; set; }
+        public bool ApplyMarket { get; set; }
 
         [DataMember]
-        public string EnableChgOrderBrokProsFees { get; set; }
+        public bool EnableChgOrderBrokProsFees { get; set; }
 
         [DataMember]
-        public string EnableProsFees { get; set; }
+        public bool EnableProsFees { get; set; }
 
         [DataMember]
         public string ExchangeOperation { get; set; }
 
         [DataMember]
-        public string IgnoreSEBIRule { get; set; }
+        public bool IgnoreSEBIRule { get; set; }
 
         [DataMember]
-        public string IncludeBF { get; set; }
+        public bool IncludeBF { get; set; }
 
         [DataMember]
-        public string MinBrokScripLevel { get; set; }
+        public bool MinBrokScripLevel { get; set; }
 
         [DataMember]
         public string Narration1 { get; set; }
@@ -155,13 +155,13 @@ namespace Model
         public string Narration4 { get; set; }
 
         [DataMember]
-        public string OptionPreCheck { get; set; }
+        public bool OptionPreCheck { get; set; }
 
         [DataMember]
         public string OptionSelect { get; set; }
 
         [DataMember]
-        public string ProceeBillData { get; set; }
+        public bool ProceeBillData { get; set; }
 
         [DataMember]
         public string SubNARRATION1 { get; set; }
@@ -230,25 +230,25 @@ namespace Model
         public string _gcLicval { get; set; }
 
         [DataMember]
-        public string myCondition { get; set; }
+        public bool myCondition { get; set; }
 
         [DataMember]
         public string CSEGMENTPERMITTED { get; set; }
 
         [DataMember]
-        public string EnableChargeMinProsFees { get; set; }
+        public bool EnableChargeMinProsFees { get; set; }
 
         [DataMember]
-        public string EnableGenComContNo { get; set; }
+        public bool EnableGenComContNo { get; set; }
 
         [DataMember]
-        public string EnableGenContNo { get; set; }
+        public bool EnableGenContNo { get; set; }
 
         [DataMember]
-        public string EnableIncAucContGen { get; set; }
+        public bool EnableIncAucContGen { get; set; }
 
         [DataMember]
-        public string GenComContNo { get; set; }
+        public bool GenComContNo { get; set; }
 
         [DataMember]
         public string OrderFlag { get; set; }

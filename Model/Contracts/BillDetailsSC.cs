@@ -8,7 +8,7 @@ namespace Model
     public class BillDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string CPoacategorycode { get; set; }
@@ -23,7 +23,7 @@ namespace Model
         public string CFileName { get; set; }
 
         [DataMember]
-        public string Dauthorizationdate { get; set; }
+        public DateTime Dauthorizationdate { get; set; }
 
         [DataMember]
         public string cMobileFamilyrelan { get; set; }

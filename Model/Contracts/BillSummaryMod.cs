@@ -32,10 +32,10 @@ namespace Model
         public string CSMSMESSAGE { get; set; }
 
         [DataMember]
-        public string NSETTLEMENT { get; set; }
+        public double NSETTLEMENT { get; set; }
 
         [DataMember]
-        public string BILLDATE { get; set; }
+        public DateTime BILLDATE { get; set; }
 
         [DataMember]
         public string BRCODE { get; set; }
@@ -50,9 +50,9 @@ namespace Model
         public string CTERMCODE { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string StockExchange { get; set; }
+        public bool StockExchange { get; set; }
     }
 }

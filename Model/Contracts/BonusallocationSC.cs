@@ -20,10 +20,10 @@ namespace Model
         public string CISINCODE { get; set; }
 
         [DataMember]
-        public string NENDRATIO { get; set; }
+        public int NENDRATIO { get; set; }
 
         [DataMember]
-        public string NSTARTRATIO { get; set; }
+        public int NSTARTRATIO { get; set; }
 
         [DataMember]
         public string NValuationper { get; set; }

@@ -17,18 +17,18 @@ namespace Model
         public string icfirmnumber { get; set; }
 
         [DataMember]
-        public string increditupto { get; set; }
+        public long increditupto { get; set; }
 
         [DataMember]
         public string incrnetavailablemargin { get; set; }
 
         [DataMember]
-        public string indebitupto { get; set; }
+        public long indebitupto { get; set; }
 
         [DataMember]
         public string indrnetavailablemargin { get; set; }
 
         [DataMember]
-        public string inproductcode { get; set; }
+        public int inproductcode { get; set; }
     }
 }

@@ -11,19 +11,19 @@ namespace Model
         public string UGrowhandle { get; set; }
 
         [DataMember]
-        public string Hold { get; set; }
+        public bool Hold { get; set; }
 
         [DataMember]
-        public string nHold { get; set; }
+        public int nHold { get; set; }
 
         [DataMember]
         public string cBranchcode { get; set; }
 
         [DataMember]
-        public string nClear { get; set; }
+        public int nClear { get; set; }
 
         [DataMember]
-        public string Clear { get; set; }
+        public bool Clear { get; set; }
 
         [DataMember]
         public string cBranchname { get; set; }

@@ -134,9 +134,9 @@ namespace Model
         public string idopendate { get; set; }
 
         [DataMember]
-        public string inbranchpincode { get; set; }
+        public double inbranchpincode { get; set; }
 
         [DataMember]
-        public string innoofcopies { get; set; }
+        public double innoofcopies { get; set; }
     }
 }

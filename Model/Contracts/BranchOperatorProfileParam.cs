@@ -131,45 +131,45 @@ namespace Model
         public string CUCCCOMPULSORY { get; set; }
 
         [DataMember]
-        public string NBILLDATEPRINT { get; set; }
+        public int NBILLDATEPRINT { get; set; }
 
         [DataMember]
-        public string NCONTRACTDAYPRINT { get; set; }
+        public int NCONTRACTDAYPRINT { get; set; }
 
         [DataMember]
-        public string NJOURNALDAYSADD { get; set; }
+        public int NJOURNALDAYSADD { get; set; }
 
         [DataMember]
-        public string NJOURNALDAYSDELETE { get; set; }
+        public int NJOURNALDAYSDELETE { get; set; }
 
         [DataMember]
-        public string NJOURNALDAYSEDIT { get; set; }
+        public int NJOURNALDAYSEDIT { get; set; }
 
         [DataMember]
-        public string NPAYMENTDAYSADD { get; set; }
+        public int NPAYMENTDAYSADD { get; set; }
 
         [DataMember]
-        public string NPAYMENTDAYSDELETE { get; set; }
+        public int NPAYMENTDAYSDELETE { get; set; }
 
         [DataMember]
-        public string NPAYMENTDAYSEDIT { get; set; }
+        public int NPAYMENTDAYSEDIT { get; set; }
 
         [DataMember]
-        public string NRECEIPTDAYSADD { get; set; }
+        public int NRECEIPTDAYSADD { get; set; }
 
         [DataMember]
-        public string NRECEIPTDAYSDELETE { get; set; }
+        public int NRECEIPTDAYSDELETE { get; set; }
 
         [DataMember]
-        public string NRECEIPTDAYSEDIT { get; set; }
+        public int NRECEIPTDAYSEDIT { get; set; }
 
         [DataMember]
-        public string NSUBBROKERAGELEVEL { get; set; }
+        public int NSUBBROKERAGELEVEL { get; set; }
 
         [DataMember]
-        public string NUSEFIRSTBENACCOUNT { get; set; }
+        public int NUSEFIRSTBENACCOUNT { get; set; }
 
         [DataMember]
-        public string NUSESECBENACCOUNT { get; set; }
+        public int NUSESECBENACCOUNT { get; set; }
     }
 }

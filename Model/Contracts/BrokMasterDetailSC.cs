@@ -20,6 +20,6 @@ namespace Model
         public string Cproddesc { get; set; }
 
         [DataMember]
-        public string Nprodcode { get; set; }
+        public int Nprodcode { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string LedgerFilter { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime TransactionDate { get; set; }
 
         [DataMember]
         public string BillFilter { get; set; }
@@ -20,7 +20,7 @@ namespace Model
         public string BranchFilter { get; set; }
 
         [DataMember]
-        public string EntireBranch { get; set; }
+        public bool EntireBranch { get; set; }
 
         [DataMember]
         public string tcCashfilter { get; set; }
@@ -29,22 +29,22 @@ namespace Model
         public string tcFofilter { get; set; }
 
         [DataMember]
-        public string DoDate { get; set; }
+        public DateTime DoDate { get; set; }
 
         [DataMember]
-        public string InterSetDate { get; set; }
+        public DateTime InterSetDate { get; set; }
 
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public int tnAngleselection { get; set; }
 
         [DataMember]
-        public string tnIncludecustodian { get; set; }
+        public int tnIncludecustodian { get; set; }
 
         [DataMember]
         public string FileName { get; set; }
 
         [DataMember]
-        public string NoOfCopies { get; set; }
+        public short NoOfCopies { get; set; }
 
         [DataMember]
         public string ReportType { get; set; }

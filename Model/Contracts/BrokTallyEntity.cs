@@ -20,10 +20,10 @@ namespace Model
         public string BookTypeCode { get; set; }
 
         [DataMember]
-        public string CrAmt { get; set; }
+        public double CrAmt { get; set; }
 
         [DataMember]
-        public string DrAmt { get; set; }
+        public double DrAmt { get; set; }
 
         [DataMember]
         public string SortOrder { get; set; }

@@ -8,13 +8,13 @@ namespace Model
     public class BuyInReversalparam
     {
         [DataMember]
-        public string tnDratleastavg { get; set; }
+        public int tnDratleastavg { get; set; }
 
         [DataMember]
-        public string tnInterexchangebuy { get; set; }
+        public int tnInterexchangebuy { get; set; }
 
         [DataMember]
-        public string tnReversalTime { get; set; }
+        public int tnReversalTime { get; set; }
 
         [DataMember]
         public string tcEndTime { get; set; }
@@ -23,9 +23,9 @@ namespace Model
         public string tcStartTime { get; set; }
 
         [DataMember]
-        public string tdReversaldate { get; set; }
+        public DateTime tdReversaldate { get; set; }
 
         [DataMember]
-        public string tdTransactiondate { get; set; }
+        public DateTime tdTransactiondate { get; set; }
     }
 }

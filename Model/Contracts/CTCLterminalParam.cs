@@ -131,12 +131,12 @@ namespace Model
         public string idncfmvalidupto { get; set; }
 
         [DataMember]
-        public string inctclpincode { get; set; }
+        public long inctclpincode { get; set; }
 
         [DataMember]
-        public string inpermanentpincode { get; set; }
+        public long inpermanentpincode { get; set; }
 
         [DataMember]
-        public string inresidentialpincode { get; set; }
+        public long inresidentialpincode { get; set; }
     }
 }

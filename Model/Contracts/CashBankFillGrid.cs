@@ -8,10 +8,10 @@ namespace Model
     public class CashBankFillGrid
     {
         [DataMember]
-        public string CrAmount { get; set; }
+        public double CrAmount { get; set; }
 
         [DataMember]
-        public string DrAmount { get; set; }
+        public double DrAmount { get; set; }
 
         [DataMember]
         public string DrCr { get; set; }
@@ -68,16 +68,16 @@ namespace Model
         public string ValMember { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string OldAcCode { get; set; }
 
         [DataMember]
-        public string RowCount { get; set; }
+        public int RowCount { get; set; }
 
         [DataMember]
-        public string InvDt { get; set; }
+        public DateTime InvDt { get; set; }
 
         [DataMember]
         public string InvNo { get; set; }
@@ -86,7 +86,7 @@ namespace Model
         public string cutrnumber { get; set; }
 
         [DataMember]
-        public string ClientBankDet { get; set; }
+        public bool ClientBankDet { get; set; }
 
         [DataMember]
         public string VoucherDate { get; set; }

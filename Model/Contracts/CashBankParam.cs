@@ -8,7 +8,7 @@ namespace Model
     public class CashBankParam
     {
         [DataMember]
-        public string bImage { get; set; }
+        public byte[] bImage { get; set; }
 
         [DataMember]
         public string bPdf { get; set; }

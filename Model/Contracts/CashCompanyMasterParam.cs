@@ -89,7 +89,7 @@ namespace Model
         public string idrecorddate { get; set; }
 
         [DataMember]
-        public string inT1scrip { get; set; }
+        public int inT1scrip { get; set; }
 
         [DataMember]
         public string inbondcompanyscrip { get; set; }
@@ -101,22 +101,22 @@ namespace Model
         public string inbonus2 { get; set; }
 
         [DataMember]
-        public string incashapprovedscrip { get; set; }
+        public int incashapprovedscrip { get; set; }
 
         [DataMember]
         public string individend { get; set; }
 
         [DataMember]
-        public string indpinactive { get; set; }
+        public int indpinactive { get; set; }
 
         [DataMember]
-        public string indpscrip { get; set; }
+        public int indpscrip { get; set; }
 
         [DataMember]
         public string inequityoriented { get; set; }
 
         [DataMember]
-        public string inexcludestamp { get; set; }
+        public int inexcludestamp { get; set; }
 
         [DataMember]
         public string infacevalue { get; set; }
@@ -128,13 +128,13 @@ namespace Model
         public string ingeneralnumerator { get; set; }
 
         [DataMember]
-        public string ingiltscrip { get; set; }
+        public int ingiltscrip { get; set; }
 
         [DataMember]
         public string inhaircut { get; set; }
 
         [DataMember]
-        public string ininactive { get; set; }
+        public int ininactive { get; set; }
 
         [DataMember]
         public string inmarketlot { get; set; }
@@ -173,7 +173,7 @@ namespace Model
         public string inrights2 { get; set; }
 
         [DataMember]
-        public string inrightscrip { get; set; }
+        public int inrightscrip { get; set; }
 
         [DataMember]
         public string inrmsfee { get; set; }
@@ -188,12 +188,12 @@ namespace Model
         public string invaluationfactor { get; set; }
 
         [DataMember]
-        public string inwarrantscrip { get; set; }
+        public int inwarrantscrip { get; set; }
 
         [DataMember]
-        public string lnExchangeScrip { get; set; }
+        public int lnExchangeScrip { get; set; }
 
         [DataMember]
-        public string nphysical { get; set; }
+        public int nphysical { get; set; }
     }
 }

@@ -23,7 +23,7 @@ namespace Model
         public string cScripname { get; set; }
 
         [DataMember]
-        public string IsDashBoard { get; set; }
+        public bool IsDashBoard { get; set; }
 
         [DataMember]
         public string OptOption { get; set; }

@@ -11,25 +11,25 @@ namespace Model
         public string tcClientfilter { get; set; }
 
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public int tnAngleselection { get; set; }
 
         [DataMember]
         public string tcScripFilter { get; set; }
 
         [DataMember]
-        public string tdEnddate { get; set; }
+        public DateTime tdEnddate { get; set; }
 
         [DataMember]
-        public string tdStartdate { get; set; }
+        public DateTime tdStartdate { get; set; }
 
         [DataMember]
         public string tcCashTransactiontype { get; set; }
 
         [DataMember]
-        public string tnEntireExchange { get; set; }
+        public int tnEntireExchange { get; set; }
 
         [DataMember]
-        public string tnEntirebooktype { get; set; }
+        public int tnEntirebooktype { get; set; }
 
         [DataMember]
         public string tcBooktypeCode { get; set; }
@@ -53,19 +53,19 @@ namespace Model
         public string tcSubstring { get; set; }
 
         [DataMember]
-        public string tdMarketDate { get; set; }
+        public DateTime tdMarketDate { get; set; }
 
         [DataMember]
-        public string tnIgnorefirmnumber { get; set; }
+        public int tnIgnorefirmnumber { get; set; }
 
         [DataMember]
-        public string tnMarkethistory { get; set; }
+        public int tnMarkethistory { get; set; }
 
         [DataMember]
-        public string tnEndsettlement { get; set; }
+        public int tnEndsettlement { get; set; }
 
         [DataMember]
-        public string tnStartsettlement { get; set; }
+        public int tnStartsettlement { get; set; }
 
         [DataMember]
         public string OptType { get; set; }
@@ -77,13 +77,13 @@ namespace Model
         public string tchavingfilter { get; set; }
 
         [DataMember]
-        public string tlIgnorebroughtforward { get; set; }
+        public bool tlIgnorebroughtforward { get; set; }
 
         [DataMember]
-        public string tnDatasessionid { get; set; }
+        public int tnDatasessionid { get; set; }
 
         [DataMember]
-        public string tnIgnoreExtra { get; set; }
+        public int tnIgnoreExtra { get; set; }
 
         [DataMember]
         public string tnIgnoreexchange { get; set; }
@@ -92,6 +92,6 @@ namespace Model
         public string tcBackend { get; set; }
 
         [DataMember]
-        public string tnShowPendingTrades { get; set; }
+        public int tnShowPendingTrades { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class CashSegmentClientEntitySC
     {
         [DataMember]
-        public string AngleSelection { get; set; }
+        public int AngleSelection { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }
@@ -17,10 +17,10 @@ namespace Model
         public string ReportType { get; set; }
 
         [DataMember]
-        public string EndDate { get; set; }
+        public DateTime EndDate { get; set; }
 
         [DataMember]
-        public string StartDate { get; set; }
+        public DateTime StartDate { get; set; }
 
         [DataMember]
         public string BrCode { get; set; }
@@ -29,13 +29,13 @@ namespace Model
         public string CTERMCODE { get; set; }
 
         [DataMember]
-        public string EntireAccounts { get; set; }
+        public int EntireAccounts { get; set; }
 
         [DataMember]
         public string FileName { get; set; }
 
         [DataMember]
-        public string MktDate { get; set; }
+        public DateTime MktDate { get; set; }
 
         [DataMember]
         public string ProductCode { get; set; }

@@ -8,6 +8,6 @@ namespace Model
     public class ChangePytRqStatusSC
     {
         [DataMember]
-        public string NSELECT { get; set; }
+        public int NSELECT { get; set; }
     }
 }

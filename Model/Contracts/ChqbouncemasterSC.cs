@@ -11,7 +11,7 @@ namespace Model
         public string CPOSTINGACCOUNT { get; set; }
 
         [DataMember]
-        public string NCHARGEAMOUNT { get; set; }
+        public int NCHARGEAMOUNT { get; set; }
 
         [DataMember]
         public string CNARRATION1 { get; set; }

@@ -104,10 +104,10 @@ namespace Model
         public string icfirmnumber { get; set; }
 
         [DataMember]
-        public string icgraceperiod { get; set; }
+        public short icgraceperiod { get; set; }
 
         [DataMember]
-        public string icintrate { get; set; }
+        public double icintrate { get; set; }
 
         [DataMember]
         public string iconesidebrok { get; set; }

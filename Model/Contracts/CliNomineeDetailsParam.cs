@@ -359,22 +359,22 @@ namespace Model
         public string icfirmnumber { get; set; }
 
         [DataMember]
-        public string id2ndGuardDateofBirth { get; set; }
+        public DateTime id2ndGuardDateofBirth { get; set; }
 
         [DataMember]
-        public string id2ndNomineeDateofBirth { get; set; }
+        public DateTime id2ndNomineeDateofBirth { get; set; }
 
         [DataMember]
-        public string id3rdGuardDateofBirth { get; set; }
+        public DateTime id3rdGuardDateofBirth { get; set; }
 
         [DataMember]
-        public string id3rdNomineeDateofBirth { get; set; }
+        public DateTime id3rdNomineeDateofBirth { get; set; }
 
         [DataMember]
-        public string idGuardDateofBirth { get; set; }
+        public DateTime idGuardDateofBirth { get; set; }
 
         [DataMember]
-        public string idNomineeDateofBirth { get; set; }
+        public DateTime idNomineeDateofBirth { get; set; }
 
         [DataMember]
         public string in2ndGuardPincode { get; set; }

@@ -8,6 +8,6 @@ namespace Model
     public class ClientAccessPasswordSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
     }
 }

@@ -26,10 +26,10 @@ namespace Model
         public string BankName { get; set; }
 
         [DataMember]
-        public string BrokTransNo { get; set; }
+        public int BrokTransNo { get; set; }
 
         [DataMember]
-        public string DEFAULTBANK { get; set; }
+        public int DEFAULTBANK { get; set; }
 
         [DataMember]
         public string BranchCode { get; set; }
@@ -44,10 +44,10 @@ namespace Model
         public string MICR { get; set; }
 
         [DataMember]
-        public string PREVIOUSDEFAULTBANK { get; set; }
+        public int PREVIOUSDEFAULTBANK { get; set; }
 
         [DataMember]
-        public string ProductCode { get; set; }
+        public int ProductCode { get; set; }
 
         [DataMember]
         public string UserAction { get; set; }
@@ -56,10 +56,10 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string RowDelete { get; set; }
+        public bool RowDelete { get; set; }
 
         [DataMember]
-        public string FinancialYear { get; set; }
+        public int FinancialYear { get; set; }
 
         [DataMember]
         public string CUPID { get; set; }

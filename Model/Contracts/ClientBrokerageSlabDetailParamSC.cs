@@ -8,7 +8,7 @@ namespace Model
     public class ClientBrokerageSlabDetailParamSC
     {
         [DataMember]
-        public string NENTIREBOOKTYPE { get; set; }
+        public int NENTIREBOOKTYPE { get; set; }
 
         [DataMember]
         public string CBRANCHFILTER { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string NENTIREPRODUCT { get; set; }
 
         [DataMember]
-        public string OptOption { get; set; }
+        public int OptOption { get; set; }
 
         [DataMember]
         public string CBOOKNAME { get; set; }
@@ -50,10 +50,10 @@ namespace Model
         public string CFIRMFILTER { get; set; }
 
         [DataMember]
-        public string DENDDATE { get; set; }
+        public DateTime DENDDATE { get; set; }
 
         [DataMember]
-        public string DSTARTDATE { get; set; }
+        public DateTime DSTARTDATE { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }

@@ -14,10 +14,10 @@ namespace Model
         public string ClientName { get; set; }
 
         [DataMember]
-        public string OtherDrCr { get; set; }
+        public int OtherDrCr { get; set; }
 
         [DataMember]
-        public string GridExpand { get; set; }
+        public bool GridExpand { get; set; }
 
         [DataMember]
         public string BrCode { get; set; }
@@ -29,13 +29,13 @@ namespace Model
         public string CSMSMESSAGE { get; set; }
 
         [DataMember]
-        public string BenAmount { get; set; }
+        public int BenAmount { get; set; }
 
         [DataMember]
         public string CSENDSMS { get; set; }
 
         [DataMember]
-        public string CollateralsAmount { get; set; }
+        public int CollateralsAmount { get; set; }
 
         [DataMember]
         public string LblFifthDrCr { get; set; }
@@ -56,12 +56,12 @@ namespace Model
         public string LblThirdDrCr { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string PoaValue { get; set; }
+        public int PoaValue { get; set; }
 
         [DataMember]
-        public string SpanReq { get; set; }
+        public int SpanReq { get; set; }
     }
 }

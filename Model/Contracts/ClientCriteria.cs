@@ -7,11 +7,25 @@ namespace Model
     [DataContract]
     public enum ClientCriteria
     {
-        [EnumMember] Dealer,
-        [EnumMember] Family,
-        [EnumMember] Introducer,
-        [EnumMember] OOWNCODE,
-        [EnumMember] SubGroup,
-        [EnumMember] None
+        [EnumMember]
+        Dealer,
+        [EnumMember]
+        Family,
+        [EnumMember]
+        Introducer,
+        [EnumMember]
+        OOWNCODE,
+        [EnumMember]
+        SubGroup,
+        [EnumMember]
+        None,
+        [EnumMember]
+        All,
+        [EnumMember]
+        Code,
+        [EnumMember]
+        Sub,
+        [EnumMember]
+        Subfamily
     }
 }

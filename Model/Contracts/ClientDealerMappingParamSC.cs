@@ -11,22 +11,22 @@ namespace Model
         public string COPTION { get; set; }
 
         [DataMember]
-        public string DENDDATE { get; set; }
+        public DateTime DENDDATE { get; set; }
 
         [DataMember]
         public string CVERSIONNUMBER { get; set; }
 
         [DataMember]
-        public string DSTARTDATE { get; set; }
+        public DateTime DSTARTDATE { get; set; }
 
         [DataMember]
-        public string NENTIREDATE { get; set; }
+        public int NENTIREDATE { get; set; }
 
         [DataMember]
-        public string dTransactionDate { get; set; }
+        public DateTime dTransactionDate { get; set; }
 
         [DataMember]
-        public string nEntireExchange { get; set; }
+        public int nEntireExchange { get; set; }
 
         [DataMember]
         public string CSTARTDEALERCODE { get; set; }
@@ -35,46 +35,46 @@ namespace Model
         public string CFIRMFILTER { get; set; }
 
         [DataMember]
-        public string NENTIREFIRM { get; set; }
+        public int NENTIREFIRM { get; set; }
 
         [DataMember]
-        public string nSebiProductFlag { get; set; }
+        public int nSebiProductFlag { get; set; }
 
         [DataMember]
-        public string NACTIVECLIENT { get; set; }
+        public int NACTIVECLIENT { get; set; }
 
         [DataMember]
-        public string NCODEFILTER { get; set; }
+        public int NCODEFILTER { get; set; }
 
         [DataMember]
-        public string NIGNOREFIRM { get; set; }
+        public int NIGNOREFIRM { get; set; }
 
         [DataMember]
         public string cExchange { get; set; }
 
         [DataMember]
-        public string nClientCategory { get; set; }
+        public int nClientCategory { get; set; }
 
         [DataMember]
-        public string nExportClearBalance { get; set; }
+        public int nExportClearBalance { get; set; }
 
         [DataMember]
-        public string nIncludeMarginAc { get; set; }
+        public int nIncludeMarginAc { get; set; }
 
         [DataMember]
-        public string NENTIRECLIENT { get; set; }
+        public int NENTIRECLIENT { get; set; }
 
         [DataMember]
-        public string NENTIREDEALER { get; set; }
+        public int NENTIREDEALER { get; set; }
 
         [DataMember]
-        public string NENTIREDEALERCODE { get; set; }
+        public int NENTIREDEALERCODE { get; set; }
 
         [DataMember]
-        public string NMODIFIEDDATA { get; set; }
+        public int NMODIFIEDDATA { get; set; }
 
         [DataMember]
-        public string SystemDate { get; set; }
+        public DateTime SystemDate { get; set; }
 
         [DataMember]
         public string cBranchCode { get; set; }
@@ -86,16 +86,16 @@ namespace Model
         public string cSegment { get; set; }
 
         [DataMember]
-        public string dNCLTransactionDate { get; set; }
+        public DateTime dNCLTransactionDate { get; set; }
 
         [DataMember]
-        public string nClientProfile { get; set; }
+        public int nClientProfile { get; set; }
 
         [DataMember]
-        public string tnIgnoreprovider { get; set; }
+        public int tnIgnoreprovider { get; set; }
 
         [DataMember]
-        public string NUSERDEFINED7 { get; set; }
+        public int NUSERDEFINED7 { get; set; }
 
         [DataMember]
         public string cFrequency { get; set; }
@@ -110,7 +110,7 @@ namespace Model
         public string cProductClassification { get; set; }
 
         [DataMember]
-        public string nSequence { get; set; }
+        public int nSequence { get; set; }
 
         [DataMember]
         public string tcCashsettlementfilter { get; set; }
@@ -128,69 +128,69 @@ namespace Model
         public string tdPoadate { get; set; }
 
         [DataMember]
-        public string tnAboveage { get; set; }
+        public double tnAboveage { get; set; }
 
         [DataMember]
-        public string tnAngleSelection { get; set; }
+        public int tnAngleSelection { get; set; }
 
         [DataMember]
-        public string tnAutotranpswreset { get; set; }
+        public int tnAutotranpswreset { get; set; }
 
         [DataMember]
-        public string tnCashcomcombined { get; set; }
+        public int tnCashcomcombined { get; set; }
 
         [DataMember]
         public string tnClearingHoliday { get; set; }
 
         [DataMember]
-        public string tnDealerexchangeselection { get; set; }
+        public int tnDealerexchangeselection { get; set; }
 
         [DataMember]
-        public string tnExcludeSuspendedscrip { get; set; }
+        public int tnExcludeSuspendedscrip { get; set; }
 
         [DataMember]
         public string tnIgnoreTodayBuy { get; set; }
 
         [DataMember]
-        public string tnIgnorecusaaccount { get; set; }
+        public int tnIgnorecusaaccount { get; set; }
 
         [DataMember]
-        public string tnIgnoreinternetclients { get; set; }
+        public int tnIgnoreinternetclients { get; set; }
 
         [DataMember]
-        public string tnIgnorezeroTransaction { get; set; }
+        public int tnIgnorezeroTransaction { get; set; }
 
         [DataMember]
-        public string tnIncludenonpoastock { get; set; }
+        public int tnIncludenonpoastock { get; set; }
 
         [DataMember]
-        public string tnInludeNRI { get; set; }
+        public int tnInludeNRI { get; set; }
 
         [DataMember]
-        public string tnLedgerpluspledgeplusearly { get; set; }
+        public int tnLedgerpluspledgeplusearly { get; set; }
 
         [DataMember]
-        public string tnLoginfirm { get; set; }
+        public int tnLoginfirm { get; set; }
 
         [DataMember]
-        public string tnMapClientstoHo { get; set; }
+        public int tnMapClientstoHo { get; set; }
 
         [DataMember]
-        public string tnOnlyActiveclients { get; set; }
+        public int tnOnlyActiveclients { get; set; }
 
         [DataMember]
-        public string tnOnlyledgerbalance { get; set; }
+        public int tnOnlyledgerbalance { get; set; }
 
         [DataMember]
-        public string tnResetansflag { get; set; }
+        public int tnResetansflag { get; set; }
 
         [DataMember]
         public string tnTplus1Basis { get; set; }
 
         [DataMember]
-        public string tnTransfermodeclearance { get; set; }
+        public int tnTransfermodeclearance { get; set; }
 
         [DataMember]
-        public string tnUnrecoamountinadhoc { get; set; }
+        public int tnUnrecoamountinadhoc { get; set; }
     }
 }

@@ -8,43 +8,43 @@ namespace Model
     public class ClientExportParam
     {
         [DataMember]
-        public string FTApiDirectExp { get; set; }
+        public int FTApiDirectExp { get; set; }
 
         [DataMember]
-        public string activeClient { get; set; }
+        public int activeClient { get; set; }
 
         [DataMember]
-        public string autoSurveillance { get; set; }
+        public int autoSurveillance { get; set; }
 
         [DataMember]
-        public string globalOfflineClient { get; set; }
+        public int globalOfflineClient { get; set; }
 
         [DataMember]
-        public string globalOnlineClient { get; set; }
+        public int globalOnlineClient { get; set; }
 
         [DataMember]
-        public string internetClient { get; set; }
+        public int internetClient { get; set; }
 
         [DataMember]
-        public string optionSelected { get; set; }
+        public int optionSelected { get; set; }
 
         [DataMember]
-        public string spanMargin { get; set; }
+        public int spanMargin { get; set; }
 
         [DataMember]
-        public string surveillance { get; set; }
+        public int surveillance { get; set; }
 
         [DataMember]
-        public string tnClientvalidation { get; set; }
+        public int tnClientvalidation { get; set; }
 
         [DataMember]
-        public string tnConverttoonline { get; set; }
+        public int tnConverttoonline { get; set; }
 
         [DataMember]
-        public string tnMarginexportindicator { get; set; }
+        public int tnMarginexportindicator { get; set; }
 
         [DataMember]
-        public string uccConfirmation { get; set; }
+        public int uccConfirmation { get; set; }
 
         [DataMember]
         public string BranchCode { get; set; }
@@ -53,16 +53,16 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string IgnoreFirmNumber { get; set; }
+        public int IgnoreFirmNumber { get; set; }
 
         [DataMember]
         public string endDate { get; set; }
 
         [DataMember]
-        public string entireBranches { get; set; }
+        public int entireBranches { get; set; }
 
         [DataMember]
-        public string entireClient { get; set; }
+        public int entireClient { get; set; }
 
         [DataMember]
         public string exportCriteria { get; set; }
@@ -80,16 +80,16 @@ namespace Model
         public string tcOptionType { get; set; }
 
         [DataMember]
-        public string timeSelection { get; set; }
+        public int timeSelection { get; set; }
 
         [DataMember]
-        public string tnSecurityPOA { get; set; }
+        public int tnSecurityPOA { get; set; }
 
         [DataMember]
-        public string tnUserDefined { get; set; }
+        public int tnUserDefined { get; set; }
 
         [DataMember]
-        public string tnUserdefined1 { get; set; }
+        public int tnUserdefined1 { get; set; }
 
         [DataMember]
         public string transactionDate { get; set; }

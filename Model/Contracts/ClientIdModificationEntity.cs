@@ -8,12 +8,12 @@ namespace Model
     public class ClientIdModificationEntity
     {
         [DataMember]
-        public string TransactionDt { get; set; }
+        public DateTime TransactionDt { get; set; }
 
         [DataMember]
-        public string chkIgInst { get; set; }
+        public int chkIgInst { get; set; }
 
         [DataMember]
-        public string chkInst { get; set; }
+        public int chkInst { get; set; }
     }
 }

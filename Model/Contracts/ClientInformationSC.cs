@@ -50,7 +50,7 @@ namespace Model
         public string Telphone1per { get; set; }
 
         [DataMember]
-        public string Pincodeper { get; set; }
+        public int Pincodeper { get; set; }
 
         [DataMember]
         public string Address1cor { get; set; }
@@ -65,7 +65,7 @@ namespace Model
         public string Fullname { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string Telphone1cor { get; set; }
@@ -77,7 +77,7 @@ namespace Model
         public string Middlename { get; set; }
 
         [DataMember]
-        public string Pincodecor { get; set; }
+        public int Pincodecor { get; set; }
 
         [DataMember]
         public string Telphone2per { get; set; }
@@ -149,7 +149,7 @@ namespace Model
         public string CCoraddressproofcode { get; set; }
 
         [DataMember]
-        public string Cfiiclient { get; set; }
+        public bool Cfiiclient { get; set; }
 
         [DataMember]
         public string Chargeservicetax { get; set; }
@@ -161,13 +161,13 @@ namespace Model
         public string Chargeturnovertax { get; set; }
 
         [DataMember]
-        public string Cinstitutionclient { get; set; }
+        public bool Cinstitutionclient { get; set; }
 
         [DataMember]
         public string Cnationalitydesc { get; set; }
 
         [DataMember]
-        public string CorrSameasPer { get; set; }
+        public bool CorrSameasPer { get; set; }
 
         [DataMember]
         public string Cothercharges { get; set; }
@@ -176,13 +176,13 @@ namespace Model
         public string Cstampcharges { get; set; }
 
         [DataMember]
-        public string Cwarehousingclient { get; set; }
+        public bool Cwarehousingclient { get; set; }
 
         [DataMember]
-        public string Nstorenetratein4Digit { get; set; }
+        public bool Nstorenetratein4Digit { get; set; }
 
         [DataMember]
-        public string CMarginclient { get; set; }
+        public bool CMarginclient { get; set; }
 
         [DataMember]
         public string CSubFamilyname { get; set; }
@@ -239,7 +239,7 @@ namespace Model
         public string Cfobrokerage { get; set; }
 
         [DataMember]
-        public string Dateofbirth { get; set; }
+        public DateTime Dateofbirth { get; set; }
 
         [DataMember]
         public string Familyname { get; set; }
@@ -248,7 +248,7 @@ namespace Model
         public string Formno { get; set; }
 
         [DataMember]
-        public string IgnorePanNoVerification { get; set; }
+        public bool IgnorePanNoVerification { get; set; }
 
         [DataMember]
         public string NameAsPerPanNoVerification { get; set; }
@@ -272,7 +272,7 @@ namespace Model
         public string cMinoraccount { get; set; }
 
         [DataMember]
-        public string nCallingfromimp { get; set; }
+        public int nCallingfromimp { get; set; }
 
         [DataMember]
         public string Clientcode { get; set; }

@@ -8,16 +8,16 @@ namespace Model
     public class ClientLedger
     {
         [DataMember]
-        public string NSELECT { get; set; }
+        public bool NSELECT { get; set; }
 
         [DataMember]
         public string CIDEXIST { get; set; }
 
         [DataMember]
-        public string NFUNDSETTLE { get; set; }
+        public int NFUNDSETTLE { get; set; }
 
         [DataMember]
-        public string NSECSETTLE { get; set; }
+        public int NSECSETTLE { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }
@@ -71,7 +71,7 @@ namespace Model
         public string CDEALERCODE { get; set; }
 
         [DataMember]
-        public string NAPPROVEDADHOC { get; set; }
+        public int NAPPROVEDADHOC { get; set; }
 
         [DataMember]
         public string NSETTLEAMT { get; set; }

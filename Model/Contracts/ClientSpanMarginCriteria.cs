@@ -14,25 +14,25 @@ namespace Model
         public string FIBSACCT { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime TransactionDate { get; set; }
 
         [DataMember]
         public string _OOWNCODE { get; set; }
 
         [DataMember]
-        public string ClientAngleSelection { get; set; }
+        public int ClientAngleSelection { get; set; }
 
         [DataMember]
-        public string PageSkipPerClient { get; set; }
+        public int PageSkipPerClient { get; set; }
 
         [DataMember]
-        public string FormType { get; set; }
+        public FormTypeName FormType { get; set; }
 
         [DataMember]
-        public string AngleSelection { get; set; }
+        public int AngleSelection { get; set; }
 
         [DataMember]
-        public string EntireAccounts { get; set; }
+        public int EntireAccounts { get; set; }
 
         [DataMember]
         public string FileName { get; set; }
@@ -44,10 +44,10 @@ namespace Model
         public string ClientListFilter { get; set; }
 
         [DataMember]
-        public string FinDate { get; set; }
+        public DateTime FinDate { get; set; }
 
         [DataMember]
-        public string NoOfCopies { get; set; }
+        public int NoOfCopies { get; set; }
 
         [DataMember]
         public string tcEndclientcode { get; set; }

@@ -20,12 +20,12 @@ namespace Model
         public string cFileName { get; set; }
 
         [DataMember]
-        public string IsFileExists { get; set; }
+        public bool IsFileExists { get; set; }
 
         [DataMember]
         public string cStatus { get; set; }
 
         [DataMember]
-        public string cTotalRecords { get; set; }
+        public int cTotalRecords { get; set; }
     }
 }

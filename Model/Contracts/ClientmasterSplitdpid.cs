@@ -32,10 +32,10 @@ namespace Model
         public string icclientname { get; set; }
 
         [DataMember]
-        public string iccrcostmin { get; set; }
+        public double iccrcostmin { get; set; }
 
         [DataMember]
-        public string iccrcostminper { get; set; }
+        public double iccrcostminper { get; set; }
 
         [DataMember]
         public string iccsdslpoaid { get; set; }
@@ -44,10 +44,10 @@ namespace Model
         public string iccterminal { get; set; }
 
         [DataMember]
-        public string icdrcostmin { get; set; }
+        public double icdrcostmin { get; set; }
 
         [DataMember]
-        public string icdrcostminper { get; set; }
+        public double icdrcostminper { get; set; }
 
         [DataMember]
         public string icfirmnumber { get; set; }
@@ -80,7 +80,7 @@ namespace Model
         public string icgrrestrico { get; set; }
 
         [DataMember]
-        public string icholdingcost { get; set; }
+        public double icholdingcost { get; set; }
 
         [DataMember]
         public string icnsdlpoacode { get; set; }
@@ -89,16 +89,16 @@ namespace Model
         public string icnsdlpoaid { get; set; }
 
         [DataMember]
-        public string icpledgecostmin { get; set; }
+        public double icpledgecostmin { get; set; }
 
         [DataMember]
-        public string icpledgecostminper { get; set; }
+        public double icpledgecostminper { get; set; }
 
         [DataMember]
-        public string icunpledgecostmin { get; set; }
+        public double icunpledgecostmin { get; set; }
 
         [DataMember]
-        public string icunpledgecostminper { get; set; }
+        public double icunpledgecostminper { get; set; }
 
         [DataMember]
         public string icuseraction { get; set; }

@@ -11,28 +11,28 @@ namespace Model
         public string DeleteFlag { get; set; }
 
         [DataMember]
-        public string DCOLRECDATE { get; set; }
+        public DateTime? DCOLRECDATE { get; set; }
 
         [DataMember]
-        public string DEXPIRYDATE { get; set; }
+        public DateTime? DEXPIRYDATE { get; set; }
 
         [DataMember]
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string NESTVALUE { get; set; }
+        public double NESTVALUE { get; set; }
 
         [DataMember]
         public string COOWNCODE { get; set; }
 
         [DataMember]
-        public string DINSTDATE { get; set; }
+        public DateTime? DINSTDATE { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public int NQUANTITY { get; set; }
 
         [DataMember]
-        public string NCOLLVALUE { get; set; }
+        public double NCOLLVALUE { get; set; }
 
         [DataMember]
         public string CSCRIPNAME { get; set; }
@@ -53,16 +53,16 @@ namespace Model
         public string CISSUEBANK { get; set; }
 
         [DataMember]
-        public string NCOLTYPE { get; set; }
+        public int NCOLTYPE { get; set; }
 
         [DataMember]
-        public string NHAIRCUT { get; set; }
+        public double NHAIRCUT { get; set; }
 
         [DataMember]
         public string NINSTNUMBER { get; set; }
 
         [DataMember]
-        public string NMARKETRATE { get; set; }
+        public int NMARKETRATE { get; set; }
 
         [DataMember]
         public string NPRODUCTCODE { get; set; }

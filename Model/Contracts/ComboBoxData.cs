@@ -20,6 +20,15 @@ namespace Model
         public string CMSBank { get; set; }
 
         [DataMember]
-        public string IsEnabled { get; set; }
+        public bool IsEnabled { get; set; }
+
+        [DataMember]
+        public string Code { get; set; }
+
+        [DataMember]
+        public string CodeDesc { get; set; }
+
+        [DataMember]
+        public string ValueMember { get; set; }
     }
 }

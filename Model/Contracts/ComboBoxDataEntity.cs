@@ -11,12 +11,12 @@ namespace Model
         public string DisplayMember { get; set; }
 
         [DataMember]
-        public string NValueMember { get; set; }
+        public int NValueMember { get; set; }
 
         [DataMember]
         public string CValueMember { get; set; }
 
         [DataMember]
-        public string nCmsType { get; set; }
+        public int nCmsType { get; set; }
     }
 }

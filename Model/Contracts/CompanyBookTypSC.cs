@@ -20,6 +20,6 @@ namespace Model
         public string cbookequalbrokerage { get; set; }
 
         [DataMember]
-        public string nBookexist { get; set; }
+        public int nBookexist { get; set; }
     }
 }

@@ -29,6 +29,6 @@ namespace Model
         public string icuseraction { get; set; }
 
         [DataMember]
-        public string inmintotalbrok { get; set; }
+        public double inmintotalbrok { get; set; }
     }
 }

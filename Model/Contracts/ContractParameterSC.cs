@@ -68,7 +68,7 @@ namespace Model
         public string NINTRAZEROBROKSTR { get; set; }
 
         [DataMember]
-        public string NPlanBased { get; set; }
+        public bool NPlanBased { get; set; }
 
         [DataMember]
         public string NORDMINPERSTR { get; set; }

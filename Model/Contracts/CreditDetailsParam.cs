@@ -11,15 +11,15 @@ namespace Model
         public string cOptionName { get; set; }
 
         [DataMember]
-        public string dCashPayoutDate { get; set; }
+        public DateTime dCashPayoutDate { get; set; }
 
         [DataMember]
-        public string dFOPayoutDate { get; set; }
+        public DateTime dFOPayoutDate { get; set; }
 
         [DataMember]
         public string cProductDescription { get; set; }
 
         [DataMember]
-        public string dTransactionDate { get; set; }
+        public DateTime dTransactionDate { get; set; }
     }
 }

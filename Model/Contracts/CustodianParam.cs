@@ -59,9 +59,9 @@ namespace Model
         public string icuact { get; set; }
 
         [DataMember]
-        public string inISDcode { get; set; }
+        public double inISDcode { get; set; }
 
         [DataMember]
-        public string inSTDcode { get; set; }
+        public double inSTDcode { get; set; }
     }
 }

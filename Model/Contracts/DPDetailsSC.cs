@@ -14,7 +14,7 @@ namespace Model
         public string Cdpid { get; set; }
 
         [DataMember]
-        public string Ndptransno { get; set; }
+        public long Ndptransno { get; set; }
 
         [DataMember]
         public string Cpoagiven { get; set; }
@@ -38,10 +38,10 @@ namespace Model
         public string Crestrict { get; set; }
 
         [DataMember]
-        public string Ndefault { get; set; }
+        public bool Ndefault { get; set; }
 
         [DataMember]
-        public string Productcode { get; set; }
+        public int Productcode { get; set; }
 
         [DataMember]
         public string Productname { get; set; }
@@ -53,12 +53,12 @@ namespace Model
         public string CDdpiflag { get; set; }
 
         [DataMember]
-        public string nSpicenonpoa { get; set; }
+        public int nSpicenonpoa { get; set; }
 
         [DataMember]
-        public string nSpicepoa { get; set; }
+        public int nSpicepoa { get; set; }
 
         [DataMember]
-        public string Cdeldpflag { get; set; }
+        public bool Cdeldpflag { get; set; }
     }
 }

@@ -7,7 +7,9 @@ namespace Model
     [DataContract]
     public enum DashBoardOption
     {
-        [EnumMember] MarketValue,
-        [EnumMember] NsdlTransaction
+        [EnumMember]
+        MarketValue,
+        [EnumMember]
+        NsdlTransaction
     }
 }

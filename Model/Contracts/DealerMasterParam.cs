@@ -74,21 +74,21 @@ namespace Model
         public string icuseraction { get; set; }
 
         [DataMember]
-        public string incategory { get; set; }
+        public int incategory { get; set; }
 
         [DataMember]
-        public string indefault { get; set; }
+        public int indefault { get; set; }
 
         [DataMember]
-        public string infsharepercent { get; set; }
+        public double infsharepercent { get; set; }
 
         [DataMember]
-        public string inmapping { get; set; }
+        public int inmapping { get; set; }
 
         [DataMember]
-        public string inpincode { get; set; }
+        public int inpincode { get; set; }
 
         [DataMember]
-        public string inssharepercent { get; set; }
+        public double inssharepercent { get; set; }
     }
 }

@@ -56,10 +56,10 @@ namespace Model
         public string FRONTCODE { get; set; }
 
         [DataMember]
-        public string INDEFAULT { get; set; }
+        public int INDEFAULT { get; set; }
 
         [DataMember]
-        public string NCATEGORY { get; set; }
+        public int NCATEGORY { get; set; }
 
         [DataMember]
         public string NFSHAREPERCENT { get; set; }
@@ -68,13 +68,13 @@ namespace Model
         public string NMAPPING { get; set; }
 
         [DataMember]
-        public string NRECORDNO { get; set; }
+        public int? NRECORDNO { get; set; }
 
         [DataMember]
         public string NSSHAREPERCENT { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string PINCODE { get; set; }

@@ -14,13 +14,13 @@ namespace Model
         public string BankName { get; set; }
 
         [DataMember]
-        public string chequeno { get; set; }
+        public double chequeno { get; set; }
 
         [DataMember]
         public string Bankcode { get; set; }
 
         [DataMember]
-        public string ChangeFlag { get; set; }
+        public bool ChangeFlag { get; set; }
 
         [DataMember]
         public string CNAME { get; set; }

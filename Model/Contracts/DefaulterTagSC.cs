@@ -11,6 +11,6 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NAUTOCLEAR { get; set; }
+        public int NAUTOCLEAR { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class DelInactiveClients
     {
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string lcClientCode { get; set; }
@@ -20,6 +20,6 @@ namespace Model
         public string lcFirmNum { get; set; }
 
         [DataMember]
-        public string lnTotDeleted { get; set; }
+        public int lnTotDeleted { get; set; }
     }
 }

@@ -17,10 +17,10 @@ namespace Model
         public string icfirmnumber { get; set; }
 
         [DataMember]
-        public string ictransactiondate { get; set; }
+        public DateTime ictransactiondate { get; set; }
 
         [DataMember]
-        public string icvoucherdate { get; set; }
+        public DateTime icvoucherdate { get; set; }
 
         [DataMember]
         public string insettlement { get; set; }

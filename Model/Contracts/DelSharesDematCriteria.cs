@@ -20,16 +20,16 @@ namespace Model
         public string FoString { get; set; }
 
         [DataMember]
-        public string DematAngleselection { get; set; }
+        public int DematAngleselection { get; set; }
 
         [DataMember]
-        public string AngleSelection { get; set; }
+        public int AngleSelection { get; set; }
 
         [DataMember]
-        public string ClientAngleSelection { get; set; }
+        public int ClientAngleSelection { get; set; }
 
         [DataMember]
-        public string FormType { get; set; }
+        public FormTypeName FormType { get; set; }
 
         [DataMember]
         public string SaudaFilter { get; set; }
@@ -56,7 +56,7 @@ namespace Model
         public string FIBSACCT { get; set; }
 
         [DataMember]
-        public string PageSkipPerClient { get; set; }
+        public int PageSkipPerClient { get; set; }
 
         [DataMember]
         public string SortingBy { get; set; }
@@ -68,16 +68,16 @@ namespace Model
         public string Booktypecode { get; set; }
 
         [DataMember]
-        public string EntireAccounts { get; set; }
+        public int EntireAccounts { get; set; }
 
         [DataMember]
         public string Exchangecode { get; set; }
 
         [DataMember]
-        public string NoOfCopies { get; set; }
+        public int NoOfCopies { get; set; }
 
         [DataMember]
-        public string Startsettlement { get; set; }
+        public int Startsettlement { get; set; }
 
         [DataMember]
         public string tdPoadate { get; set; }
@@ -86,10 +86,10 @@ namespace Model
         public string Backend { get; set; }
 
         [DataMember]
-        public string Datasessionid { get; set; }
+        public int Datasessionid { get; set; }
 
         [DataMember]
-        public string ExchAngleSelection { get; set; }
+        public int ExchAngleSelection { get; set; }
 
         [DataMember]
         public string ExchDematFilter { get; set; }
@@ -113,7 +113,7 @@ namespace Model
         public string Mainstring { get; set; }
 
         [DataMember]
-        public string Onlymismatch { get; set; }
+        public int Onlymismatch { get; set; }
 
         [DataMember]
         public string Option { get; set; }

@@ -11,16 +11,16 @@ namespace Model
         public string Status { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
-        public string EndDate { get; set; }
+        public DateTime EndDate { get; set; }
 
         [DataMember]
         public string Oowncode { get; set; }
 
         [DataMember]
-        public string StartDate { get; set; }
+        public DateTime StartDate { get; set; }
 
         [DataMember]
         public string TransactionType { get; set; }

@@ -17,10 +17,10 @@ namespace Model
         public string Cexchange { get; set; }
 
         [DataMember]
-        public string Dtdelvalidupto { get; set; }
+        public DateTime Dtdelvalidupto { get; set; }
 
         [DataMember]
-        public string NProductcode { get; set; }
+        public int NProductcode { get; set; }
 
         [DataMember]
         public string Cbooktype { get; set; }
@@ -29,9 +29,9 @@ namespace Model
         public string Cproddesc { get; set; }
 
         [DataMember]
-        public string NBroktransno { get; set; }
+        public int NBroktransno { get; set; }
 
         [DataMember]
-        public string Rowid { get; set; }
+        public int Rowid { get; set; }
     }
 }

@@ -32,9 +32,9 @@ namespace Model
         public string icuseraction { get; set; }
 
         [DataMember]
-        public string inMaxOrderbrok { get; set; }
+        public double inMaxOrderbrok { get; set; }
 
         [DataMember]
-        public string incontractbrok { get; set; }
+        public double incontractbrok { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class DeliveryRequestEntity
     {
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime TransactionDate { get; set; }
 
         [DataMember]
         public string ClientCode { get; set; }
@@ -20,13 +20,13 @@ namespace Model
         public string BranchCode { get; set; }
 
         [DataMember]
-        public string TotalRequestAmount { get; set; }
+        public decimal TotalRequestAmount { get; set; }
 
         [DataMember]
-        public string NewMarketValue { get; set; }
+        public int NewMarketValue { get; set; }
 
         [DataMember]
-        public string TotalReleaseStockAmount { get; set; }
+        public decimal TotalReleaseStockAmount { get; set; }
 
         [DataMember]
         public string BranchName { get; set; }
@@ -50,10 +50,10 @@ namespace Model
         public string ClientDebitBalance { get; set; }
 
         [DataMember]
-        public string MarketRate { get; set; }
+        public double MarketRate { get; set; }
 
         [DataMember]
-        public string MarketValue { get; set; }
+        public decimal MarketValue { get; set; }
 
         [DataMember]
         public string MinDate { get; set; }
@@ -62,6 +62,6 @@ namespace Model
         public string PanNumber { get; set; }
 
         [DataMember]
-        public string TotalAvailableMargin { get; set; }
+        public int TotalAvailableMargin { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class DematRequestSC
     {
         [DataMember]
-        public string NTOKENNUMBER { get; set; }
+        public int NTOKENNUMBER { get; set; }
 
         [DataMember]
         public string CSTATUS { get; set; }
@@ -32,6 +32,6 @@ namespace Model
         public string DREQUESTDATE { get; set; }
 
         [DataMember]
-        public string NQUANTITYTGIVEN { get; set; }
+        public double NQUANTITYTGIVEN { get; set; }
     }
 }

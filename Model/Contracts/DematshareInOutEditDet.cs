@@ -20,7 +20,7 @@ namespace Model
         public string CBOOKTYPECODE { get; set; }
 
         [DataMember]
-        public string NSETTLEMENT { get; set; }
+        public double NSETTLEMENT { get; set; }
 
         [DataMember]
         public string RowState { get; set; }
@@ -35,13 +35,13 @@ namespace Model
         public string CRECDEPOSITORY { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string NRECQTY { get; set; }
+        public double? NRECQTY { get; set; }
 
         [DataMember]
-        public string NTRANSACTION { get; set; }
+        public long NTRANSACTION { get; set; }
 
         [DataMember]
         public string CEXCHOPERATION { get; set; }

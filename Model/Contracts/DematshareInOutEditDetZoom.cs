@@ -26,13 +26,13 @@ namespace Model
         public string CCLIENTNAME { get; set; }
 
         [DataMember]
-        public string NProdCd { get; set; }
+        public short? NProdCd { get; set; }
 
         [DataMember]
-        public string DEXECDATE { get; set; }
+        public DateTime? DEXECDATE { get; set; }
 
         [DataMember]
-        public string NRowhandle { get; set; }
+        public int NRowhandle { get; set; }
 
         [DataMember]
         public string CGIVDEPOSITORY { get; set; }
@@ -50,13 +50,13 @@ namespace Model
         public string CEXCHCODE { get; set; }
 
         [DataMember]
-        public string NGIVQTY { get; set; }
+        public double? NGIVQTY { get; set; }
 
         [DataMember]
         public string CDEMAT { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string CALLOCCODE { get; set; }
@@ -77,13 +77,13 @@ namespace Model
         public string DTOFTRAN { get; set; }
 
         [DataMember]
-        public string NRECQTY { get; set; }
+        public double? NRECQTY { get; set; }
 
         [DataMember]
         public string NSETTLEMENT { get; set; }
 
         [DataMember]
-        public string NTRANSACTION { get; set; }
+        public long NTRANSACTION { get; set; }
 
         [DataMember]
         public string CSCRIPCODE { get; set; }

@@ -11,6 +11,6 @@ namespace Model
         public string Deposithead { get; set; }
 
         [DataMember]
-        public string Depositheadindex { get; set; }
+        public int Depositheadindex { get; set; }
     }
 }

@@ -8,6 +8,6 @@ namespace Model
     public class DigitalContract
     {
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
     }
 }

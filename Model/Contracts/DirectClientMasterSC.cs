@@ -29,6 +29,6 @@ namespace Model
         public string DIRECTCLINTDPID { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
     }
 }

@@ -8,16 +8,16 @@ namespace Model
     public class DistinctiveNumbrs
     {
         [DataMember]
-        public string Qty { get; set; }
+        public double? Qty { get; set; }
 
         [DataMember]
-        public string StartDist { get; set; }
+        public double? StartDist { get; set; }
 
         [DataMember]
-        public string TDdate { get; set; }
+        public DateTime? TDdate { get; set; }
 
         [DataMember]
-        public string EndDist { get; set; }
+        public double? EndDist { get; set; }
 
         [DataMember]
         public string Certificate { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string DOCIMG { get; set; }
+        public byte[] DOCIMG { get; set; }
 
         [DataMember]
         public string NEKYCDOUCMENTNO { get; set; }

@@ -20,9 +20,9 @@ namespace Model
         public string DOPENINGTO { get; set; }
 
         [DataMember]
-        public string NENTIRECLSTATUS { get; set; }
+        public int NENTIRECLSTATUS { get; set; }
 
         [DataMember]
-        public string NENTIREOPDATE { get; set; }
+        public int NENTIREOPDATE { get; set; }
     }
 }

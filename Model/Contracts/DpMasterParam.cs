@@ -71,7 +71,7 @@ namespace Model.Paramaters
         public string Pager { get; set; }
 
         [DataMember]
-        public string PinCode { get; set; }
+        public int PinCode { get; set; }
 
         [DataMember]
         public string State { get; set; }

@@ -20,7 +20,7 @@ namespace Model
         public string Depository { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
         public string Defaulter { get; set; }
@@ -29,6 +29,6 @@ namespace Model
         public string Fareflect { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
     }
 }

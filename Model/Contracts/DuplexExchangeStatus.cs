@@ -17,6 +17,6 @@ namespace Model
         public string Settlement { get; set; }
 
         [DataMember]
-        public string TotalRecords { get; set; }
+        public int TotalRecords { get; set; }
     }
 }

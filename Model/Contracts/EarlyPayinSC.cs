@@ -17,7 +17,7 @@ namespace Model
         public string CMARKETTYPE { get; set; }
 
         [DataMember]
-        public string NACTUALQTY { get; set; }
+        public int NACTUALQTY { get; set; }
 
         [DataMember]
         public string VALLAN { get; set; }

@@ -17,10 +17,10 @@ namespace Model
         public string CSUBOPTION { get; set; }
 
         [DataMember]
-        public string NSUBOPTIONID { get; set; }
+        public int NSUBOPTIONID { get; set; }
 
         [DataMember]
-        public string NPARENTID { get; set; }
+        public int NPARENTID { get; set; }
 
         [DataMember]
         public string cUserAction { get; set; }

@@ -17,15 +17,15 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string DSTARTDATE { get; set; }
+        public DateTime DSTARTDATE { get; set; }
 
         [DataMember]
-        public string NINTERVALDAYS { get; set; }
+        public int NINTERVALDAYS { get; set; }
 
         [DataMember]
         public string CREPORTCODE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
     }
 }

@@ -119,7 +119,7 @@ namespace Model
         public string SentTo { get; set; }
 
         [DataMember]
-        public string SentType { get; set; }
+        public int SentType { get; set; }
 
         [DataMember]
         public string BranchCode { get; set; }
@@ -131,7 +131,7 @@ namespace Model
         public string FILEPATH { get; set; }
 
         [DataMember]
-        public string IsSelectedRows { get; set; }
+        public bool IsSelectedRows { get; set; }
 
         [DataMember]
         public string NACTUALCNT { get; set; }
@@ -203,7 +203,7 @@ namespace Model
         public string DTRANSACTIONDATE { get; set; }
 
         [DataMember]
-        public string DTSENDDATETIME { get; set; }
+        public DateTime DTSENDDATETIME { get; set; }
 
         [DataMember]
         public string Dispatchmode { get; set; }

@@ -7,6 +7,7 @@ namespace Model
     [DataContract]
     public enum EmailSendingStatus
     {
-        [EnumMember] Completed
+        [EnumMember]
+        Completed
     }
 }

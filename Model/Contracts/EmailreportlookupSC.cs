@@ -11,9 +11,9 @@ namespace Model
         public string CEMAIL { get; set; }
 
         [DataMember]
-        public string DSTARTDATE { get; set; }
+        public DateTime DSTARTDATE { get; set; }
 
         [DataMember]
-        public string NINTERVALDAYS { get; set; }
+        public int NINTERVALDAYS { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class EmployeeTargetMaster
     {
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
         public string cDesignation { get; set; }
@@ -20,21 +20,21 @@ namespace Model
         public string icuact { get; set; }
 
         [DataMember]
-        public string nAUM { get; set; }
+        public double nAUM { get; set; }
 
         [DataMember]
-        public string nIncentive { get; set; }
+        public double nIncentive { get; set; }
 
         [DataMember]
-        public string nMFlumpsum { get; set; }
+        public double nMFlumpsum { get; set; }
 
         [DataMember]
-        public string nNoofacccounts { get; set; }
+        public long nNoofacccounts { get; set; }
 
         [DataMember]
-        public string nNooftimes { get; set; }
+        public double nNooftimes { get; set; }
 
         [DataMember]
-        public string nnoofsip { get; set; }
+        public long nnoofsip { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class ExcelSettingsSC
     {
         [DataMember]
-        public string ColFSize { get; set; }
+        public int? ColFSize { get; set; }
 
         [DataMember]
         public string ColFontFamily { get; set; }
@@ -26,13 +26,13 @@ namespace Model
         public string HeaderF { get; set; }
 
         [DataMember]
-        public string HeaderFSize { get; set; }
+        public double HeaderFSize { get; set; }
 
         [DataMember]
         public string RowEvenB { get; set; }
 
         [DataMember]
-        public string RowFSize { get; set; }
+        public double RowFSize { get; set; }
 
         [DataMember]
         public string RowOddB { get; set; }

@@ -7,9 +7,13 @@ namespace Model
     [DataContract]
     public enum ExceptionType
     {
-        [EnumMember] Error,
-        [EnumMember] Information,
-        [EnumMember] Validation,
-        [EnumMember] Warning
+        [EnumMember]
+        Error,
+        [EnumMember]
+        Information,
+        [EnumMember]
+        Validation,
+        [EnumMember]
+        Warning
     }
 }

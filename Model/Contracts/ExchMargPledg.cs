@@ -8,12 +8,12 @@ namespace Model
     public class ExchMargPledg
     {
         [DataMember]
-        public string NENTEREDQTY { get; set; }
+        public int NENTEREDQTY { get; set; }
 
         [DataMember]
-        public string Indexvalue { get; set; }
+        public int Indexvalue { get; set; }
 
         [DataMember]
-        public string NENTEREDVALUE { get; set; }
+        public int NENTEREDVALUE { get; set; }
     }
 }

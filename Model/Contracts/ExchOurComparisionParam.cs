@@ -41,24 +41,24 @@ namespace Model
         public string tdStartdate { get; set; }
 
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public short tnAngleselection { get; set; }
 
         [DataMember]
-        public string tnDatasessionid { get; set; }
+        public int tnDatasessionid { get; set; }
 
         [DataMember]
-        public string tnEntireZone { get; set; }
+        public int tnEntireZone { get; set; }
 
         [DataMember]
-        public string tnEntirebranch { get; set; }
+        public int tnEntirebranch { get; set; }
 
         [DataMember]
-        public string tnEntiredate { get; set; }
+        public int tnEntiredate { get; set; }
 
         [DataMember]
-        public string tnEntireregion { get; set; }
+        public int tnEntireregion { get; set; }
 
         [DataMember]
-        public string tnInclstkprice { get; set; }
+        public int tnInclstkprice { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public string Nselect { get; set; }
+        public bool Nselect { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string GROUPCODE { get; set; }
 
         [DataMember]
-        public string VALLAN { get; set; }
+        public int VALLAN { get; set; }
 
         [DataMember]
         public string CDEPOSITORY { get; set; }
@@ -35,7 +35,7 @@ namespace Model
         public string CORDERBY { get; set; }
 
         [DataMember]
-        public string BVOLATILITYFILE { get; set; }
+        public bool BVOLATILITYFILE { get; set; }
 
         [DataMember]
         public string CNINERESON { get; set; }
@@ -95,16 +95,16 @@ namespace Model
         public string tcOriginalPath { get; set; }
 
         [DataMember]
-        public string TDCLOSEOUT { get; set; }
+        public DateTime TDCLOSEOUT { get; set; }
 
         [DataMember]
-        public string NSPEEDAUTOUPLOAD { get; set; }
+        public int NSPEEDAUTOUPLOAD { get; set; }
 
         [DataMember]
         public string TCEXCHMARGINFILE_1 { get; set; }
 
         [DataMember]
-        public string DOPDATE { get; set; }
+        public DateTime DOPDATE { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }
@@ -113,19 +113,19 @@ namespace Model
         public string FileDirectry { get; set; }
 
         [DataMember]
-        public string NCDSLPOCKENBL { get; set; }
+        public int NCDSLPOCKENBL { get; set; }
 
         [DataMember]
-        public string NDIRECTCDSLNSDL { get; set; }
+        public int NDIRECTCDSLNSDL { get; set; }
 
         [DataMember]
-        public string NENTIRESERIES { get; set; }
+        public int NENTIRESERIES { get; set; }
 
         [DataMember]
         public string NNSDLEDPM { get; set; }
 
         [DataMember]
-        public string NREASONCODE { get; set; }
+        public int NREASONCODE { get; set; }
 
         [DataMember]
         public string cMainmember { get; set; }
@@ -134,19 +134,19 @@ namespace Model
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string DCLDATE { get; set; }
+        public DateTime DCLDATE { get; set; }
 
         [DataMember]
         public string DEXCUTIONDT { get; set; }
 
         [DataMember]
-        public string IsFileExists { get; set; }
+        public bool IsFileExists { get; set; }
 
         [DataMember]
-        public string NBENACCTRANSF { get; set; }
+        public int NBENACCTRANSF { get; set; }
 
         [DataMember]
-        public string NSTOCKHOLTRANS { get; set; }
+        public int NSTOCKHOLTRANS { get; set; }
 
         [DataMember]
         public string Nproductcode { get; set; }
@@ -185,7 +185,7 @@ namespace Model
         public string NEASIFORMAT { get; set; }
 
         [DataMember]
-        public string NENDSERIES { get; set; }
+        public int NENDSERIES { get; set; }
 
         [DataMember]
         public string NMUTUALFUNDHC { get; set; }
@@ -200,7 +200,7 @@ namespace Model
         public string NSEPERATEFILE { get; set; }
 
         [DataMember]
-        public string NSTARTSERIES { get; set; }
+        public int NSTARTSERIES { get; set; }
 
         [DataMember]
         public string NUCCCOMPULSORY { get; set; }
@@ -233,25 +233,25 @@ namespace Model
         public string DMARGINDATE { get; set; }
 
         [DataMember]
-        public string EncryptFile { get; set; }
+        public int EncryptFile { get; set; }
 
         [DataMember]
         public string NMARGINSETNO { get; set; }
 
         [DataMember]
-        public string NVALUFACTR { get; set; }
+        public int NVALUFACTR { get; set; }
 
         [DataMember]
-        public string SETTLEVALLAN { get; set; }
+        public int SETTLEVALLAN { get; set; }
 
         [DataMember]
         public string TDTRANSACTIONDATE { get; set; }
 
         [DataMember]
-        public string TNEXTRAMARGIN { get; set; }
+        public int TNEXTRAMARGIN { get; set; }
 
         [DataMember]
-        public string TRFVALLAN { get; set; }
+        public int TRFVALLAN { get; set; }
 
         [DataMember]
         public string tcMainFilename { get; set; }
@@ -272,15 +272,15 @@ namespace Model
         public string tcOriginalPath_1 { get; set; }
 
         [DataMember]
-        public string tn5050logic { get; set; }
+        public int tn5050logic { get; set; }
 
         [DataMember]
-        public string tnExchangepledgestocks { get; set; }
+        public int tnExchangepledgestocks { get; set; }
 
         [DataMember]
-        public string tnNewformat { get; set; }
+        public int tnNewformat { get; set; }
 
         [DataMember]
-        public string tnPeakformat { get; set; }
+        public int tnPeakformat { get; set; }
     }
 }

@@ -8,13 +8,13 @@ namespace Model
     public class ExtraDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
-        public string Dpoadatefunds { get; set; }
+        public DateTime? Dpoadatefunds { get; set; }
 
         [DataMember]
-        public string Dpoadatesecs { get; set; }
+        public DateTime? Dpoadatesecs { get; set; }
 
         [DataMember]
         public string cChargeCode { get; set; }
@@ -23,12 +23,12 @@ namespace Model
         public string Cdomicile { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string Spanintereston { get; set; }
 
         [DataMember]
-        public string ActiveClient { get; set; }
+        public bool ActiveClient { get; set; }
     }
 }

@@ -14,10 +14,10 @@ namespace Model
         public string Cexchange { get; set; }
 
         [DataMember]
-        public string Dtclientextravalidupto { get; set; }
+        public DateTime Dtclientextravalidupto { get; set; }
 
         [DataMember]
-        public string Nproductcode { get; set; }
+        public int Nproductcode { get; set; }
 
         [DataMember]
         public string Clientextrabrokcode { get; set; }
@@ -29,9 +29,9 @@ namespace Model
         public string Cproddesc { get; set; }
 
         [DataMember]
-        public string NBroktransno { get; set; }
+        public int NBroktransno { get; set; }
 
         [DataMember]
-        public string Rowid { get; set; }
+        public int Rowid { get; set; }
     }
 }

@@ -17,10 +17,10 @@ namespace Model
         public string FamilyFilter { get; set; }
 
         [DataMember]
-        public string IgnoreSoftProv { get; set; }
+        public int IgnoreSoftProv { get; set; }
 
         [DataMember]
-        public string RecAddClient { get; set; }
+        public bool RecAddClient { get; set; }
 
         [DataMember]
         public string RegionFilter { get; set; }

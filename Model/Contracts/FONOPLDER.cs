@@ -23,6 +23,6 @@ namespace Model
         public string CSENDSMS { get; set; }
 
         [DataMember]
-        public string NFNETRECPAY { get; set; }
+        public int NFNETRECPAY { get; set; }
     }
 }

@@ -26,16 +26,16 @@ namespace Model
         public string tcVersioncontrol { get; set; }
 
         [DataMember]
-        public string tnDealerfrontendcode { get; set; }
+        public int tnDealerfrontendcode { get; set; }
 
         [DataMember]
-        public string tnDealermaster { get; set; }
+        public int tnDealermaster { get; set; }
 
         [DataMember]
-        public string tnIgnoreprovider { get; set; }
+        public int tnIgnoreprovider { get; set; }
 
         [DataMember]
-        public string tnProductclassification { get; set; }
+        public int tnProductclassification { get; set; }
 
         [DataMember]
         public string tcClientcode { get; set; }
@@ -44,16 +44,16 @@ namespace Model
         public string tdTransactiondate { get; set; }
 
         [DataMember]
-        public string tnDealerexchangeselection { get; set; }
+        public int tnDealerexchangeselection { get; set; }
 
         [DataMember]
-        public string tnEntireclients { get; set; }
+        public int tnEntireclients { get; set; }
 
         [DataMember]
-        public string tnLowestDealer { get; set; }
+        public int tnLowestDealer { get; set; }
 
         [DataMember]
-        public string tnOptionselected { get; set; }
+        public int tnOptionselected { get; set; }
 
         [DataMember]
         public string OptionName { get; set; }
@@ -65,24 +65,24 @@ namespace Model
         public string tdRbirefdate { get; set; }
 
         [DataMember]
-        public string tnCommoninternetdealer { get; set; }
+        public int tnCommoninternetdealer { get; set; }
 
         [DataMember]
-        public string tnGlobalnetaverage { get; set; }
+        public int tnGlobalnetaverage { get; set; }
 
         [DataMember]
-        public string tnHasindicator { get; set; }
+        public int tnHasindicator { get; set; }
 
         [DataMember]
-        public string tnIpaddress { get; set; }
+        public int tnIpaddress { get; set; }
 
         [DataMember]
-        public string tnLowestdealer { get; set; }
+        public int tnLowestdealer { get; set; }
 
         [DataMember]
-        public string tnUsecommonscripmaster { get; set; }
+        public int tnUsecommonscripmaster { get; set; }
 
         [DataMember]
-        public string tnVarmargin { get; set; }
+        public int tnVarmargin { get; set; }
     }
 }

@@ -20,7 +20,7 @@ namespace Model
         public string TaxPayReason4 { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string Cnationalitycodegur { get; set; }
@@ -50,13 +50,13 @@ namespace Model
         public string Cnationalitydescth { get; set; }
 
         [DataMember]
-        public string InPerResident { get; set; }
+        public bool InPerResident { get; set; }
 
         [DataMember]
-        public string InUSCitizen { get; set; }
+        public bool InUSCitizen { get; set; }
 
         [DataMember]
-        public string InUSResident { get; set; }
+        public bool InUSResident { get; set; }
 
         [DataMember]
         public string TaxPayReason1Desc { get; set; }

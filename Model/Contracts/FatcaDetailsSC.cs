@@ -8,7 +8,7 @@ namespace Model
     public class FatcaDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string CorpServicesCode { get; set; }
@@ -144,5 +144,8 @@ namespace Model
 
         [DataMember]
         public string cTaxresidence4 { get; set; }
+
+        [DataMember]
+        public string ListedExchName { get; set; }
     }
 }

@@ -17,6 +17,6 @@ namespace Model
         public string ExceptionMessage { get; set; }
 
         [DataMember]
-        public string ExceptionType { get; set; }
+        public ExceptionType ExceptionType { get; set; }
     }
 }

@@ -8,15 +8,15 @@ namespace Model
     public class FileDetailsFinStatement
     {
         [DataMember]
-        public string SelectedClient { get; set; }
+        public int SelectedClient { get; set; }
 
         [DataMember]
         public string FileName { get; set; }
 
         [DataMember]
-        public string NoOfCopies { get; set; }
+        public int NoOfCopies { get; set; }
 
         [DataMember]
-        public string PageSkip { get; set; }
+        public int PageSkip { get; set; }
     }
 }

@@ -29,7 +29,7 @@ namespace Model
         public string Account { get; set; }
 
         [DataMember]
-        public string Amount { get; set; }
+        public int Amount { get; set; }
 
         [DataMember]
         public string BankName { get; set; }

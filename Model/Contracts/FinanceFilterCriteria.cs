@@ -11,10 +11,10 @@ namespace Model
         public string ExchangeName { get; set; }
 
         [DataMember]
-        public string EntireExchange { get; set; }
+        public int EntireExchange { get; set; }
 
         [DataMember]
-        public string PrintWithoutTxn { get; set; }
+        public int PrintWithoutTxn { get; set; }
 
         [DataMember]
         public string SebiNumber { get; set; }
@@ -23,19 +23,19 @@ namespace Model
         public string StartCode { get; set; }
 
         [DataMember]
-        public string EndDate { get; set; }
+        public DateTime EndDate { get; set; }
 
         [DataMember]
-        public string FinConfirmation { get; set; }
+        public int FinConfirmation { get; set; }
 
         [DataMember]
-        public string IgnoreFirmNumber { get; set; }
+        public int IgnoreFirmNumber { get; set; }
 
         [DataMember]
         public string SegmentName { get; set; }
 
         [DataMember]
-        public string StartDate { get; set; }
+        public DateTime StartDate { get; set; }
 
         [DataMember]
         public string Criteria { get; set; }
@@ -47,25 +47,25 @@ namespace Model
         public string SplMsg { get; set; }
 
         [DataMember]
-        public string EntireBranch { get; set; }
+        public int EntireBranch { get; set; }
 
         [DataMember]
-        public string GroupSelection { get; set; }
+        public int GroupSelection { get; set; }
 
         [DataMember]
         public string BranchCode { get; set; }
 
         [DataMember]
-        public string EntireOperation { get; set; }
+        public int EntireOperation { get; set; }
 
         [DataMember]
-        public string IncludeMargin { get; set; }
+        public int IncludeMargin { get; set; }
 
         [DataMember]
         public string OperationName { get; set; }
 
         [DataMember]
-        public string ProductSelection { get; set; }
+        public int ProductSelection { get; set; }
 
         [DataMember]
         public string SortingBy { get; set; }
@@ -74,55 +74,55 @@ namespace Model
         public string ProductName { get; set; }
 
         [DataMember]
-        public string AngleSelectionClient { get; set; }
+        public int AngleSelectionClient { get; set; }
 
         [DataMember]
         public string CriteriaEnum { get; set; }
 
         [DataMember]
-        public string EntireSegment { get; set; }
+        public int EntireSegment { get; set; }
 
         [DataMember]
         public string GroupName { get; set; }
 
         [DataMember]
-        public string QueryFilterCriteria { get; set; }
+        public int QueryFilterCriteria { get; set; }
 
         [DataMember]
-        public string EntireAccounts { get; set; }
+        public int EntireAccounts { get; set; }
 
         [DataMember]
-        public string ExcludeEConfirmation { get; set; }
+        public int ExcludeEConfirmation { get; set; }
 
         [DataMember]
-        public string SingleLineNarr { get; set; }
+        public int SingleLineNarr { get; set; }
 
         [DataMember]
-        public string FileType { get; set; }
+        public int FileType { get; set; }
 
         [DataMember]
-        public string OnlyClient { get; set; }
+        public int OnlyClient { get; set; }
 
         [DataMember]
-        public string ProductCode { get; set; }
+        public int ProductCode { get; set; }
 
         [DataMember]
-        public string tnParticularExchange { get; set; }
+        public int tnParticularExchange { get; set; }
 
         [DataMember]
         public string DatFilePath { get; set; }
 
         [DataMember]
-        public string EnableProduct { get; set; }
+        public bool EnableProduct { get; set; }
 
         [DataMember]
-        public string UDSSelected { get; set; }
+        public int UDSSelected { get; set; }
 
         [DataMember]
-        public string ConfirmStatement { get; set; }
+        public int ConfirmStatement { get; set; }
 
         [DataMember]
-        public string EnableExchange { get; set; }
+        public bool EnableExchange { get; set; }
 
         [DataMember]
         public string InternalCode { get; set; }
@@ -134,7 +134,7 @@ namespace Model
         public string ShowLedgerDetails { get; set; }
 
         [DataMember]
-        public string AlphaSel { get; set; }
+        public int AlphaSel { get; set; }
 
         [DataMember]
         public string ClientNameFrom { get; set; }
@@ -146,37 +146,37 @@ namespace Model
         public string DataCriteria { get; set; }
 
         [DataMember]
-        public string EnableBranch { get; set; }
+        public bool EnableBranch { get; set; }
 
         [DataMember]
-        public string EnableClient { get; set; }
+        public bool EnableClient { get; set; }
 
         [DataMember]
-        public string EnableGroup { get; set; }
+        public bool EnableGroup { get; set; }
 
         [DataMember]
-        public string EnableOperation { get; set; }
+        public bool EnableOperation { get; set; }
 
         [DataMember]
-        public string EnableSegment { get; set; }
+        public bool EnableSegment { get; set; }
 
         [DataMember]
-        public string EntAcc { get; set; }
+        public int EntAcc { get; set; }
 
         [DataMember]
-        public string EntireAlphabeticalSelect { get; set; }
+        public int EntireAlphabeticalSelect { get; set; }
 
         [DataMember]
-        public string EntireRange { get; set; }
+        public int EntireRange { get; set; }
 
         [DataMember]
-        public string FDEntireExchange { get; set; }
+        public int FDEntireExchange { get; set; }
 
         [DataMember]
         public string FDExchange { get; set; }
 
         [DataMember]
-        public string FamilySelection { get; set; }
+        public int FamilySelection { get; set; }
 
         [DataMember]
         public string FileName { get; set; }
@@ -188,19 +188,19 @@ namespace Model
         public string FromName { get; set; }
 
         [DataMember]
-        public string IncludeBeneficiary { get; set; }
+        public int IncludeBeneficiary { get; set; }
 
         [DataMember]
-        public string NoOfCopies { get; set; }
+        public int NoOfCopies { get; set; }
 
         [DataMember]
-        public string OrderBy { get; set; }
+        public int OrderBy { get; set; }
 
         [DataMember]
-        public string PdfOnly { get; set; }
+        public bool PdfOnly { get; set; }
 
         [DataMember]
-        public string RangeSelected { get; set; }
+        public int RangeSelected { get; set; }
 
         [DataMember]
         public string SendOutPutTo { get; set; }
@@ -212,10 +212,10 @@ namespace Model
         public string UDSString { get; set; }
 
         [DataMember]
-        public string redAlpha { get; set; }
+        public int redAlpha { get; set; }
 
         [DataMember]
-        public string PageSkipPerClient { get; set; }
+        public int PageSkipPerClient { get; set; }
 
         [DataMember]
         public string tcFileType { get; set; }

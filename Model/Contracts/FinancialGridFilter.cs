@@ -14,13 +14,13 @@ namespace Model
         public string strSub { get; set; }
 
         [DataMember]
-        public string EndDate { get; set; }
+        public DateTime EndDate { get; set; }
 
         [DataMember]
-        public string StartDate { get; set; }
+        public DateTime StartDate { get; set; }
 
         [DataMember]
-        public string AngleSelection { get; set; }
+        public int AngleSelection { get; set; }
 
         [DataMember]
         public string PreFinancialYear { get; set; }
@@ -29,7 +29,7 @@ namespace Model
         public string FIBSACCT { get; set; }
 
         [DataMember]
-        public string IgnoreFirmNumber { get; set; }
+        public int IgnoreFirmNumber { get; set; }
 
         [DataMember]
         public string FirmCodes { get; set; }
@@ -38,10 +38,10 @@ namespace Model
         public string ExchangeName { get; set; }
 
         [DataMember]
-        public string IgnoreExchange { get; set; }
+        public int IgnoreExchange { get; set; }
 
         [DataMember]
-        public string PerticularBranch { get; set; }
+        public int PerticularBranch { get; set; }
 
         [DataMember]
         public string strBackEnd { get; set; }
@@ -53,10 +53,10 @@ namespace Model
         public string strMain { get; set; }
 
         [DataMember]
-        public string OnlyClient { get; set; }
+        public int OnlyClient { get; set; }
 
         [DataMember]
-        public string PerticularExchange { get; set; }
+        public int PerticularExchange { get; set; }
 
         [DataMember]
         public string SortingBy { get; set; }
@@ -65,16 +65,16 @@ namespace Model
         public string BranchCode { get; set; }
 
         [DataMember]
-        public string tnOnlyactiveclients { get; set; }
+        public int tnOnlyactiveclients { get; set; }
 
         [DataMember]
-        public string DataSessionID { get; set; }
+        public int DataSessionID { get; set; }
 
         [DataMember]
-        public string IgnoreStartDate { get; set; }
+        public int IgnoreStartDate { get; set; }
 
         [DataMember]
-        public string tnEconfirmFlag { get; set; }
+        public int tnEconfirmFlag { get; set; }
 
         [DataMember]
         public string ShowPageNumber { get; set; }
@@ -86,7 +86,7 @@ namespace Model
         public string tcNSDL_Software { get; set; }
 
         [DataMember]
-        public string tnIncldeDPBalance { get; set; }
+        public int tnIncldeDPBalance { get; set; }
 
         [DataMember]
         public string tnSkipPage { get; set; }
@@ -95,10 +95,10 @@ namespace Model
         public string OptionType { get; set; }
 
         [DataMember]
-        public string lstList { get; set; }
+        public List<string> lstList { get; set; }
 
         [DataMember]
-        public string lstpOutPutLst { get; set; }
+        public List<string> lstpOutPutLst { get; set; }
 
         [DataMember]
         public string tnAuthSignEveryPage { get; set; }
@@ -110,6 +110,6 @@ namespace Model
         public string SendOuput { get; set; }
 
         [DataMember]
-        public string tnFinanceDematDos { get; set; }
+        public int tnFinanceDematDos { get; set; }
     }
 }

@@ -26,27 +26,27 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string CrAmt { get; set; }
+        public int CrAmt { get; set; }
 
         [DataMember]
-        public string DrAmt { get; set; }
+        public int DrAmt { get; set; }
 
         [DataMember]
         public string SpecialString { get; set; }
 
         [DataMember]
-        public string BankReco { get; set; }
+        public int BankReco { get; set; }
 
         [DataMember]
-        public string FinalAmt { get; set; }
+        public double FinalAmt { get; set; }
 
         [DataMember]
         public string TransactionDate { get; set; }
 
         [DataMember]
-        public string EntryDate { get; set; }
+        public DateTime EntryDate { get; set; }
 
         [DataMember]
-        public string Product { get; set; }
+        public int Product { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NTOTALAMOUNT { get; set; }
+        public double NTOTALAMOUNT { get; set; }
 
         [DataMember]
         public string CCLIENTNAME { get; set; }

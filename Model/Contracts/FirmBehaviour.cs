@@ -8,33 +8,33 @@ namespace Model
     public class FirmBehaviour
     {
         [DataMember]
-        public string nMaxbrokallowed { get; set; }
+        public double nMaxbrokallowed { get; set; }
 
         [DataMember]
-        public string DisallowCashinstrate { get; set; }
+        public int DisallowCashinstrate { get; set; }
 
         [DataMember]
-        public string IncdecMarket { get; set; }
+        public double IncdecMarket { get; set; }
 
         [DataMember]
-        public string IncdecNet { get; set; }
+        public double IncdecNet { get; set; }
 
         [DataMember]
-        public string Incdecbrokerage { get; set; }
+        public double Incdecbrokerage { get; set; }
 
         [DataMember]
-        public string Institutionrateupdate { get; set; }
+        public int Institutionrateupdate { get; set; }
 
         [DataMember]
-        public string nCclposting { get; set; }
+        public int nCclposting { get; set; }
 
         [DataMember]
         public string nGlobalproductcharge { get; set; }
 
         [DataMember]
-        public string nRunTurnbrokonrefresh { get; set; }
+        public int nRunTurnbrokonrefresh { get; set; }
 
         [DataMember]
-        public string nRunlotforinstitution { get; set; }
+        public int nRunlotforinstitution { get; set; }
     }
 }

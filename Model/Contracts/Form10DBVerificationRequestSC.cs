@@ -17,7 +17,7 @@ namespace Model
         public string dtStartDate { get; set; }
 
         [DataMember]
-        public string intIgnoreFirmNumber { get; set; }
+        public int intIgnoreFirmNumber { get; set; }
 
         [DataMember]
         public string strOptionName { get; set; }

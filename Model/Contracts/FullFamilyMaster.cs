@@ -107,13 +107,13 @@ namespace Model
         public string CSTATUSTYPE { get; set; }
 
         [DataMember]
-        public string NACTIVE { get; set; }
+        public int NACTIVE { get; set; }
 
         [DataMember]
         public string NALLOWACC { get; set; }
 
         [DataMember]
-        public string NPINCODE { get; set; }
+        public int NPINCODE { get; set; }
 
         [DataMember]
         public string USERACTION { get; set; }
@@ -125,13 +125,13 @@ namespace Model
         public string CSEGMENTDETAILS { get; set; }
 
         [DataMember]
-        public string NAPPLYCHANGES { get; set; }
+        public int NAPPLYCHANGES { get; set; }
 
         [DataMember]
         public string NROWNUMBER { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string crealfamilycode { get; set; }

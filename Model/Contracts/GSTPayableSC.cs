@@ -62,22 +62,22 @@ namespace Model
         public string MOBILE { get; set; }
 
         [DataMember]
-        public string NCGSTDIFF { get; set; }
+        public int NCGSTDIFF { get; set; }
 
         [DataMember]
         public string NCORRPINCODE { get; set; }
 
         [DataMember]
-        public string NIGSTDIFF { get; set; }
+        public int NIGSTDIFF { get; set; }
 
         [DataMember]
         public string NPINCODE { get; set; }
 
         [DataMember]
-        public string NSGSTDIFF { get; set; }
+        public int NSGSTDIFF { get; set; }
 
         [DataMember]
-        public string NUGSTDIFF { get; set; }
+        public int NUGSTDIFF { get; set; }
 
         [DataMember]
         public string PAGER { get; set; }

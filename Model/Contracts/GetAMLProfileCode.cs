@@ -8,40 +8,40 @@ namespace Model
     public class GetAMLProfileCode
     {
         [DataMember]
-        public string AMLCode { get; set; }
+        public int AMLCode { get; set; }
 
         [DataMember]
-        public string DailyDeliTurn { get; set; }
+        public int DailyDeliTurn { get; set; }
 
         [DataMember]
-        public string DailyJobTurn { get; set; }
+        public int DailyJobTurn { get; set; }
 
         [DataMember]
-        public string DailyPayments { get; set; }
+        public double DailyPayments { get; set; }
 
         [DataMember]
-        public string DailyReceipts { get; set; }
+        public double DailyReceipts { get; set; }
 
         [DataMember]
-        public string DeliTotTurn { get; set; }
+        public int DeliTotTurn { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
-        public string TillDateTotTurn { get; set; }
+        public int TillDateTotTurn { get; set; }
 
         [DataMember]
-        public string TotalDeliTurn { get; set; }
+        public int TotalDeliTurn { get; set; }
 
         [DataMember]
-        public string TotalJobTurn { get; set; }
+        public int TotalJobTurn { get; set; }
 
         [DataMember]
-        public string TotalPayments { get; set; }
+        public double TotalPayments { get; set; }
 
         [DataMember]
-        public string TotalReceipts { get; set; }
+        public double TotalReceipts { get; set; }
 
         [DataMember]
         public string icuact { get; set; }

@@ -11,12 +11,12 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string NELIGIBLE { get; set; }
+        public int NELIGIBLE { get; set; }
 
         [DataMember]
-        public string NMAXLIMIT { get; set; }
+        public double NMAXLIMIT { get; set; }
 
         [DataMember]
-        public string NVALFACTOR { get; set; }
+        public double NVALFACTOR { get; set; }
     }
 }

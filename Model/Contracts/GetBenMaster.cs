@@ -14,16 +14,16 @@ namespace Model
         public string CBENDPID { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
-        public string NCMACCOUNT { get; set; }
+        public int NCMACCOUNT { get; set; }
 
         [DataMember]
         public string CBENIDCode { get; set; }
 
         [DataMember]
-        public string nexchangemargin { get; set; }
+        public int nexchangemargin { get; set; }
 
         [DataMember]
         public string CBENACCNO { get; set; }
@@ -50,12 +50,12 @@ namespace Model
         public string CSEGMENT { get; set; }
 
         [DataMember]
-        public string NMAXLINE { get; set; }
+        public int NMAXLINE { get; set; }
 
         [DataMember]
         public string NNBFCAPPROVEDSCRIPS { get; set; }
 
         [DataMember]
-        public string NSTARTNO { get; set; }
+        public int NSTARTNO { get; set; }
     }
 }

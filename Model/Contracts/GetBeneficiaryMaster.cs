@@ -20,9 +20,9 @@ namespace Model
         public string NCMACCOUNT { get; set; }
 
         [DataMember]
-        public string NNBFCAPPROVEDSCRIPS { get; set; }
+        public int NNBFCAPPROVEDSCRIPS { get; set; }
 
         [DataMember]
-        public string NPLEDGEACCOUNT { get; set; }
+        public int NPLEDGEACCOUNT { get; set; }
     }
 }

@@ -68,7 +68,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public string NSTKPICKUP { get; set; }
+        public int NSTKPICKUP { get; set; }
 
         [DataMember]
         public string StartSlipNumber { get; set; }
@@ -98,10 +98,10 @@ namespace Model
         public string EndSlipNumber { get; set; }
 
         [DataMember]
-        public string MaxEntries { get; set; }
+        public int MaxEntries { get; set; }
 
         [DataMember]
-        public string NPICKUPQTY { get; set; }
+        public int NPICKUPQTY { get; set; }
 
         [DataMember]
         public string PINCODE { get; set; }
@@ -110,6 +110,6 @@ namespace Model
         public string STATE { get; set; }
 
         [DataMember]
-        public string StartSerial { get; set; }
+        public int StartSerial { get; set; }
     }
 }

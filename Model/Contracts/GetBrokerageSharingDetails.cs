@@ -8,33 +8,33 @@ namespace Model
     public class GetBrokerageSharingDetails
     {
         [DataMember]
-        public string BROKRATE { get; set; }
+        public int BROKRATE { get; set; }
 
         [DataMember]
         public string BROKRS { get; set; }
 
         [DataMember]
-        public string DBROKRATE { get; set; }
+        public int DBROKRATE { get; set; }
 
         [DataMember]
         public string DBROKRS { get; set; }
 
         [DataMember]
-        public string ENDRS { get; set; }
+        public double ENDRS { get; set; }
 
         [DataMember]
         public string FUTRSORPER { get; set; }
 
         [DataMember]
-        public string FUTURESSHAREPER { get; set; }
+        public int FUTURESSHAREPER { get; set; }
 
         [DataMember]
-        public string OPTIONSSHAREPER { get; set; }
+        public int OPTIONSSHAREPER { get; set; }
 
         [DataMember]
         public string OPTRSORPER { get; set; }
 
         [DataMember]
-        public string STARTS { get; set; }
+        public double STARTS { get; set; }
     }
 }

@@ -8,15 +8,15 @@ namespace Model
     public class GetCarryForwardBrokerageDetails
     {
         [DataMember]
-        public string BROKRATE { get; set; }
+        public double BROKRATE { get; set; }
 
         [DataMember]
         public string BROKRS { get; set; }
 
         [DataMember]
-        public string ENDRS { get; set; }
+        public double ENDRS { get; set; }
 
         [DataMember]
-        public string STARTS { get; set; }
+        public double STARTS { get; set; }
     }
 }

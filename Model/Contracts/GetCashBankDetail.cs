@@ -14,10 +14,10 @@ namespace Model
         public string BANKCODE { get; set; }
 
         [DataMember]
-        public string ChkGrdSelect { get; set; }
+        public bool ChkGrdSelect { get; set; }
 
         [DataMember]
-        public string BANKRECO { get; set; }
+        public int BANKRECO { get; set; }
 
         [DataMember]
         public string BANKNAME { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string CSMSMESSAGE { get; set; }
 
         [DataMember]
-        public string IsImage { get; set; }
+        public bool IsImage { get; set; }
 
         [DataMember]
         public string cNarration1 { get; set; }

@@ -8,9 +8,9 @@ namespace Model
     public class GetCashCollateralDate
     {
         [DataMember]
-        public string EndDate { get; set; }
+        public DateTime EndDate { get; set; }
 
         [DataMember]
-        public string StartDate { get; set; }
+        public DateTime StartDate { get; set; }
     }
 }

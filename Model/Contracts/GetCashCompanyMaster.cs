@@ -35,34 +35,34 @@ namespace Model
         public string INTERNALCODE { get; set; }
 
         [DataMember]
-        public string LNDPSCRIP { get; set; }
+        public int LNDPSCRIP { get; set; }
 
         [DataMember]
-        public string LNEXCHANGESCRIP { get; set; }
+        public int LNEXCHANGESCRIP { get; set; }
 
         [DataMember]
-        public string LNGILTSCRIP { get; set; }
+        public int LNGILTSCRIP { get; set; }
 
         [DataMember]
-        public string LNRIGHTSSCRIP { get; set; }
+        public int LNRIGHTSSCRIP { get; set; }
 
         [DataMember]
         public string MAXLIMIT { get; set; }
 
         [DataMember]
-        public string NCASHAPPROVEDSCRIP { get; set; }
+        public int NCASHAPPROVEDSCRIP { get; set; }
 
         [DataMember]
         public string NIFITYSCRIP { get; set; }
 
         [DataMember]
-        public string NRECORDNO { get; set; }
+        public int NRECORDNO { get; set; }
 
         [DataMember]
-        public string NT1SCRIP { get; set; }
+        public int NT1SCRIP { get; set; }
 
         [DataMember]
-        public string NWARRANTSCRIP { get; set; }
+        public int NWARRANTSCRIP { get; set; }
 
         [DataMember]
         public string TELNOFEN { get; set; }
@@ -74,6 +74,6 @@ namespace Model
         public string nMtfValFact { get; set; }
 
         [DataMember]
-        public string nexcludestamp { get; set; }
+        public int nexcludestamp { get; set; }
     }
 }

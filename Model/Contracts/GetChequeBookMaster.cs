@@ -14,16 +14,16 @@ namespace Model
         public string BankCode { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
-        public string BookNumber { get; set; }
+        public double BookNumber { get; set; }
 
         [DataMember]
-        public string EndNum { get; set; }
+        public double EndNum { get; set; }
 
         [DataMember]
-        public string StartNum { get; set; }
+        public double StartNum { get; set; }
 
         [DataMember]
         public string icuact { get; set; }

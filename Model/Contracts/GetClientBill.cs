@@ -11,13 +11,13 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NCRAMOUNT { get; set; }
+        public decimal NCRAMOUNT { get; set; }
 
         [DataMember]
         public string NCRNOTINCL { get; set; }
 
         [DataMember]
-        public string NDRAMOUNT { get; set; }
+        public decimal NDRAMOUNT { get; set; }
 
         [DataMember]
         public string NDRNOTINCL { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string MarginType { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
         public string RiskID { get; set; }
@@ -26,60 +26,60 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string AdditionalMarginPercent { get; set; }
+        public double AdditionalMarginPercent { get; set; }
 
         [DataMember]
-        public string BookedLossBenefit { get; set; }
+        public double BookedLossBenefit { get; set; }
 
         [DataMember]
-        public string BookedProfitBenefit { get; set; }
+        public double BookedProfitBenefit { get; set; }
 
         [DataMember]
-        public string M2MLossBenefit { get; set; }
+        public double M2MLossBenefit { get; set; }
 
         [DataMember]
-        public string M2MProfitBenefit { get; set; }
+        public double M2MProfitBenefit { get; set; }
 
         [DataMember]
-        public string DeliveryOrderAllowed { get; set; }
+        public double DeliveryOrderAllowed { get; set; }
 
         [DataMember]
-        public string DeliveryPercent { get; set; }
+        public double DeliveryPercent { get; set; }
 
         [DataMember]
-        public string IngoreDervExpoMargin { get; set; }
+        public double IngoreDervExpoMargin { get; set; }
 
         [DataMember]
-        public string IngoreSpanMargin { get; set; }
+        public double IngoreSpanMargin { get; set; }
 
         [DataMember]
-        public string MarginOrderAllowed { get; set; }
+        public double MarginOrderAllowed { get; set; }
 
         [DataMember]
-        public string MarginPercent { get; set; }
+        public double MarginPercent { get; set; }
 
         [DataMember]
-        public string TopUpPerExposure { get; set; }
+        public double TopUpPerExposure { get; set; }
 
         [DataMember]
-        public string TopUpPerSpan { get; set; }
+        public double TopUpPerSpan { get; set; }
 
         [DataMember]
-        public string nBEN { get; set; }
+        public double nBEN { get; set; }
 
         [DataMember]
-        public string nCollat { get; set; }
+        public double nCollat { get; set; }
 
         [DataMember]
-        public string nPOA { get; set; }
+        public double nPOA { get; set; }
 
         [DataMember]
         public string rowState { get; set; }
 
         [DataMember]
-        public string IsNewClient { get; set; }
+        public bool IsNewClient { get; set; }
 
         [DataMember]
-        public string SquareOffTime { get; set; }
+        public DateTime SquareOffTime { get; set; }
     }
 }

@@ -8,33 +8,33 @@ namespace Model
     public class GetClientScripDetails
     {
         [DataMember]
-        public string BROKRATE { get; set; }
+        public int BROKRATE { get; set; }
 
         [DataMember]
         public string BROKRS { get; set; }
 
         [DataMember]
-        public string DBROKRATE { get; set; }
+        public int DBROKRATE { get; set; }
 
         [DataMember]
         public string DBROKRS { get; set; }
 
         [DataMember]
-        public string ENDRS { get; set; }
+        public int ENDRS { get; set; }
 
         [DataMember]
-        public string OPENPOS { get; set; }
+        public int OPENPOS { get; set; }
 
         [DataMember]
         public string OPPOSRS { get; set; }
 
         [DataMember]
-        public string STARTS { get; set; }
+        public double STARTS { get; set; }
 
         [DataMember]
         public string VSQAURERS { get; set; }
 
         [DataMember]
-        public string VSQUARE { get; set; }
+        public int VSQUARE { get; set; }
     }
 }

@@ -11,15 +11,15 @@ namespace Model
         public string CSTAMPINRS { get; set; }
 
         [DataMember]
-        public string NENDQTY { get; set; }
+        public int NENDQTY { get; set; }
 
         [DataMember]
-        public string NQTYMULTIPLE { get; set; }
+        public int NQTYMULTIPLE { get; set; }
 
         [DataMember]
-        public string NSTAMPRATE { get; set; }
+        public int NSTAMPRATE { get; set; }
 
         [DataMember]
-        public string NSTARTQTY { get; set; }
+        public double NSTARTQTY { get; set; }
     }
 }

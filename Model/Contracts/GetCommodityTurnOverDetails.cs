@@ -17,18 +17,18 @@ namespace Model
         public string CVATINRS { get; set; }
 
         [DataMember]
-        public string NDELSTAMPRATE { get; set; }
+        public double NDELSTAMPRATE { get; set; }
 
         [DataMember]
-        public string NENDQTY { get; set; }
+        public double NENDQTY { get; set; }
 
         [DataMember]
-        public string NSTAMPRATE { get; set; }
+        public double NSTAMPRATE { get; set; }
 
         [DataMember]
-        public string NSTARTQTY { get; set; }
+        public double NSTARTQTY { get; set; }
 
         [DataMember]
-        public string NVATRATE { get; set; }
+        public double NVATRATE { get; set; }
     }
 }

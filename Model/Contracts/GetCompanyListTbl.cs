@@ -17,6 +17,6 @@ namespace Model
         public string CSYMBOL { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class GetConsolidatedScripBrkDetails
     {
         [DataMember]
-        public string BROKRATE { get; set; }
+        public int BROKRATE { get; set; }
 
         [DataMember]
         public string BROKRS { get; set; }
@@ -17,13 +17,13 @@ namespace Model
         public string CONTBROK { get; set; }
 
         [DataMember]
-        public string DBROKRATE { get; set; }
+        public int DBROKRATE { get; set; }
 
         [DataMember]
         public string DBROKRS { get; set; }
 
         [DataMember]
-        public string OPENPOS { get; set; }
+        public int OPENPOS { get; set; }
 
         [DataMember]
         public string OPPOSRS { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string VSQAURERS { get; set; }
 
         [DataMember]
-        public string VSQUARE { get; set; }
+        public int VSQUARE { get; set; }
 
         [DataMember]
         public string BROKCODE { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string NROWNUMBER { get; set; }
 
         [DataMember]
-        public string ProductCode { get; set; }
+        public int ProductCode { get; set; }
 
         [DataMember]
         public string ReplaceCode { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string FIBSACCT { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string ADDRESS1 { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class GetDeliveryBrokerageDetails
     {
         [DataMember]
-        public string BROKRATE { get; set; }
+        public int BROKRATE { get; set; }
 
         [DataMember]
         public string BROKRS { get; set; }
@@ -17,12 +17,12 @@ namespace Model
         public string DSQRS { get; set; }
 
         [DataMember]
-        public string DSQUARE { get; set; }
+        public int DSQUARE { get; set; }
 
         [DataMember]
-        public string ENDRS { get; set; }
+        public int ENDRS { get; set; }
 
         [DataMember]
-        public string STARTS { get; set; }
+        public double STARTS { get; set; }
     }
 }

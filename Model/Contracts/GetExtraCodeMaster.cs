@@ -14,6 +14,6 @@ namespace Model
         public string INTERNALDESCRIPTION { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string CUSERFIRMCODE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string CFIRMNAME { get; set; }
@@ -26,6 +26,6 @@ namespace Model
         public string Firm_Code { get; set; }
 
         [DataMember]
-        public string NNBFCFIRM { get; set; }
+        public int NNBFCFIRM { get; set; }
     }
 }

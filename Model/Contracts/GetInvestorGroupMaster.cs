@@ -11,6 +11,6 @@ namespace Model
         public string Country { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
     }
 }

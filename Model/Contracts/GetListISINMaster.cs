@@ -23,6 +23,6 @@ namespace Model
         public string ISINTYPE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class GetNormalBrokerageDetails
     {
         [DataMember]
-        public string BROKRATE { get; set; }
+        public int BROKRATE { get; set; }
 
         [DataMember]
         public string BROKRS { get; set; }
@@ -17,24 +17,24 @@ namespace Model
         public string DSQRS { get; set; }
 
         [DataMember]
-        public string DSQUARE { get; set; }
+        public int DSQUARE { get; set; }
 
         [DataMember]
-        public string ENDRS { get; set; }
+        public int ENDRS { get; set; }
 
         [DataMember]
-        public string OPENPOS { get; set; }
+        public int OPENPOS { get; set; }
 
         [DataMember]
         public string OPPOSRS { get; set; }
 
         [DataMember]
-        public string STARTS { get; set; }
+        public double STARTS { get; set; }
 
         [DataMember]
         public string VSQAURERS { get; set; }
 
         [DataMember]
-        public string VSQUARE { get; set; }
+        public int VSQUARE { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string BROKDEFAULT { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
         public string BROKCODE { get; set; }
@@ -20,6 +20,6 @@ namespace Model
         public string BROKNAME { get; set; }
 
         [DataMember]
-        public string MINBROK { get; set; }
+        public double MINBROK { get; set; }
     }
 }

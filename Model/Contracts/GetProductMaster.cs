@@ -5,10 +5,10 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class GetProductMaster
+    public class GetProductMaster : IDisposable
     {
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public double NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string CPRODUCTDESCRIPTION { get; set; }
@@ -17,13 +17,13 @@ namespace Model
         public string CPRODTYPE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string CSEGMENT { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
         public string CASIANPROFILE { get; set; }
@@ -50,9 +50,14 @@ namespace Model
         public string CASIANDRBALANCE { get; set; }
 
         [DataMember]
-        public string NASIANDRBALANCE { get; set; }
+        public int NASIANDRBALANCE { get; set; }
 
         [DataMember]
         public string USERACTION { get; set; }
+
+        /// <summary>Holds no resources; the callers dispose it when they are done with it.</summary>
+        public void Dispose()
+        {
+        }
     }
 }

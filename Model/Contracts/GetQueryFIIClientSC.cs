@@ -11,7 +11,7 @@ namespace Model
         public string OOWNCODE { get; set; }
 
         [DataMember]
-        public string NFORMATNUMBER { get; set; }
+        public int NFORMATNUMBER { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }

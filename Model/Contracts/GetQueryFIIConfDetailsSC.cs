@@ -23,10 +23,10 @@ namespace Model
         public string CSUFFIXVALUE { get; set; }
 
         [DataMember]
-        public string NEXCELCOLUMN { get; set; }
+        public int NEXCELCOLUMN { get; set; }
 
         [DataMember]
-        public string NORDERNUMBER { get; set; }
+        public int NORDERNUMBER { get; set; }
 
         [DataMember]
         public string CGROUPFIELDNAME { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string OOWNCODE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }
@@ -41,7 +41,7 @@ namespace Model
         public string CTELEPHONE1 { get; set; }
 
         [DataMember]
-        public string NRELATIONSHIPPINCODE { get; set; }
+        public int NRELATIONSHIPPINCODE { get; set; }
 
         [DataMember]
         public string CFINANCIALYEAR { get; set; }
@@ -59,21 +59,21 @@ namespace Model
         public string Cincentivetype { get; set; }
 
         [DataMember]
-        public string NFSHAREPERCENT { get; set; }
+        public double NFSHAREPERCENT { get; set; }
 
         [DataMember]
-        public string NSSHAREPERCENT { get; set; }
+        public double NSSHAREPERCENT { get; set; }
 
         [DataMember]
         public string USERACTION { get; set; }
 
         [DataMember]
-        public string icdateofjoining { get; set; }
+        public DateTime icdateofjoining { get; set; }
 
         [DataMember]
-        public string icdateofresignation { get; set; }
+        public DateTime icdateofresignation { get; set; }
 
         [DataMember]
-        public string insalary { get; set; }
+        public int insalary { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string ccboSelectionCriteria { get; set; }
 
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
         public string cccboFirm { get; set; }
@@ -41,13 +41,13 @@ namespace Model
         public string ctxtCheque { get; set; }
 
         [DataMember]
-        public string lchkIgNBFC { get; set; }
+        public bool lchkIgNBFC { get; set; }
 
         [DataMember]
         public string ncboTranto { get; set; }
 
         [DataMember]
-        public string nchkDedDay { get; set; }
+        public double nchkDedDay { get; set; }
 
         [DataMember]
         public string ntxtBatchNo { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class GetScripChargesException
     {
         [DataMember]
-        public string STARTDATE { get; set; }
+        public DateTime STARTDATE { get; set; }
 
         [DataMember]
         public string ENDDATE { get; set; }
@@ -41,7 +41,7 @@ namespace Model
         public string NOPTCHARGES { get; set; }
 
         [DataMember]
-        public string NRECORDNO { get; set; }
+        public int? NRECORDNO { get; set; }
 
         [DataMember]
         public string PURCHASERATE { get; set; }
@@ -53,9 +53,9 @@ namespace Model
         public string inblockpercentage { get; set; }
 
         [DataMember]
-        public string inonlyledgercredit { get; set; }
+        public int inonlyledgercredit { get; set; }
 
         [DataMember]
-        public string inonlypoaclients { get; set; }
+        public int inonlypoaclients { get; set; }
     }
 }

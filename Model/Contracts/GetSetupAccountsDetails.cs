@@ -35,7 +35,7 @@ namespace Model
         public string BANKCODE { get; set; }
 
         [DataMember]
-        public string TRANSACTIONNO { get; set; }
+        public int TRANSACTIONNO { get; set; }
 
         [DataMember]
         public string CMSBANK { get; set; }

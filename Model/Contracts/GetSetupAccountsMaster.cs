@@ -14,7 +14,7 @@ namespace Model
         public string FIBSACCT { get; set; }
 
         [DataMember]
-        public string NRECORDNO { get; set; }
+        public int? NRECORDNO { get; set; }
 
         [DataMember]
         public string ACCTTYPE { get; set; }
@@ -83,7 +83,7 @@ namespace Model
         public string PANGIR { get; set; }
 
         [DataMember]
-        public string PINCODE { get; set; }
+        public double PINCODE { get; set; }
 
         [DataMember]
         public string POWEROFATTORNEY { get; set; }

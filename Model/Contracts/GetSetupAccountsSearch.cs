@@ -20,6 +20,6 @@ namespace Model
         public string BRANCHNAME { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
     }
 }

@@ -11,10 +11,10 @@ namespace Model
         public string CFaYear { get; set; }
 
         [DataMember]
-        public string DFinancialStartDate { get; set; }
+        public DateTime DFinancialStartDate { get; set; }
 
         [DataMember]
-        public string DFinancialEndDate { get; set; }
+        public DateTime DFinancialEndDate { get; set; }
 
         [DataMember]
         public string CDelRequestEndTime { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string _DLDStartDate { get; set; }
 
         [DataMember]
-        public string NNbfcBreakupValue { get; set; }
+        public long NNbfcBreakupValue { get; set; }
 
         [DataMember]
         public string CBackupDrive { get; set; }
@@ -50,16 +50,16 @@ namespace Model
         public string CNewVersion { get; set; }
 
         [DataMember]
-        public string DGlobalEndDate { get; set; }
+        public DateTime DGlobalEndDate { get; set; }
 
         [DataMember]
-        public string DGlobalStartDate { get; set; }
+        public DateTime DGlobalStartDate { get; set; }
 
         [DataMember]
         public string NNbfcMinimumBalance { get; set; }
 
         [DataMember]
-        public string NSEBIMTFNETWORTH { get; set; }
+        public long NSEBIMTFNETWORTH { get; set; }
 
         [DataMember]
         public string CASPEmail { get; set; }
@@ -323,7 +323,7 @@ namespace Model
         public string NNbfcClientLimit { get; set; }
 
         [DataMember]
-        public string NNbfcNetWorth { get; set; }
+        public long NNbfcNetWorth { get; set; }
 
         [DataMember]
         public string NSMSProvider { get; set; }
@@ -338,7 +338,7 @@ namespace Model
         public string _CLDNsdlBackOffice { get; set; }
 
         [DataMember]
-        public string _DLDEndDate { get; set; }
+        public DateTime _DLDEndDate { get; set; }
 
         [DataMember]
         public string _NNbfcClientLimit { get; set; }

@@ -8,52 +8,52 @@ namespace Model
     public class GetSoftwareBehaviour
     {
         [DataMember]
-        public string BseAutoCustodian { get; set; }
+        public int BseAutoCustodian { get; set; }
 
         [DataMember]
-        public string CCMCheckerMaker { get; set; }
+        public int CCMCheckerMaker { get; set; }
 
         [DataMember]
-        public string CheckDuplicateReceiptCheque { get; set; }
+        public int CheckDuplicateReceiptCheque { get; set; }
 
         [DataMember]
-        public string CheckerAllowDelete { get; set; }
+        public int CheckerAllowDelete { get; set; }
 
         [DataMember]
-        public string ChkMakerJournalAtho { get; set; }
+        public int ChkMakerJournalAtho { get; set; }
 
         [DataMember]
-        public string ChkMakerPaymentAtho { get; set; }
+        public int ChkMakerPaymentAtho { get; set; }
 
         [DataMember]
-        public string ChkMakerReceiptAtho { get; set; }
+        public int ChkMakerReceiptAtho { get; set; }
 
         [DataMember]
-        public string ClientExternalInterface { get; set; }
+        public int ClientExternalInterface { get; set; }
 
         [DataMember]
-        public string ContractAutoSequenceNumber { get; set; }
+        public int ContractAutoSequenceNumber { get; set; }
 
         [DataMember]
-        public string CurrencyMinimum { get; set; }
+        public int CurrencyMinimum { get; set; }
 
         [DataMember]
-        public string DaysBeforeValidity { get; set; }
+        public int DaysBeforeValidity { get; set; }
 
         [DataMember]
-        public string DerivativesMinimum { get; set; }
+        public int DerivativesMinimum { get; set; }
 
         [DataMember]
-        public string DisAllowCashInstrate { get; set; }
+        public int DisAllowCashInstrate { get; set; }
 
         [DataMember]
-        public string DisAllowFoInstrate { get; set; }
+        public int DisAllowFoInstrate { get; set; }
 
         [DataMember]
-        public string DratLeastAvg { get; set; }
+        public int DratLeastAvg { get; set; }
 
         [DataMember]
-        public string ExchangeLogoOptional { get; set; }
+        public int ExchangeLogoOptional { get; set; }
 
         [DataMember]
         public string FinanceCrColorIndicator { get; set; }
@@ -62,61 +62,61 @@ namespace Model
         public string FinanceDrColorIndicator { get; set; }
 
         [DataMember]
-        public string FlashZeroBrokerage { get; set; }
+        public int FlashZeroBrokerage { get; set; }
 
         [DataMember]
-        public string FoAllowNegative { get; set; }
+        public int FoAllowNegative { get; set; }
 
         [DataMember]
-        public string GenerateClientCode { get; set; }
+        public int GenerateClientCode { get; set; }
 
         [DataMember]
-        public string GenerateFamilyCode { get; set; }
+        public int GenerateFamilyCode { get; set; }
 
         [DataMember]
-        public string GlobalBenToPoolChg { get; set; }
+        public int GlobalBenToPoolChg { get; set; }
 
         [DataMember]
-        public string GlobalProductCharge { get; set; }
+        public int GlobalProductCharge { get; set; }
 
         [DataMember]
-        public string GraceOnRunning { get; set; }
+        public int GraceOnRunning { get; set; }
 
         [DataMember]
         public string HostName { get; set; }
 
         [DataMember]
-        public string HtmlPassword { get; set; }
+        public int HtmlPassword { get; set; }
 
         [DataMember]
-        public string IgnoreFirmName { get; set; }
+        public int IgnoreFirmName { get; set; }
 
         [DataMember]
-        public string IgnorePostingOfCharges { get; set; }
+        public int IgnorePostingOfCharges { get; set; }
 
         [DataMember]
-        public string IncDecBrokerage { get; set; }
+        public int IncDecBrokerage { get; set; }
 
         [DataMember]
-        public string IncDecMarketRate { get; set; }
+        public int IncDecMarketRate { get; set; }
 
         [DataMember]
-        public string IncDecNetrate { get; set; }
+        public int IncDecNetrate { get; set; }
 
         [DataMember]
-        public string InclGlobBrok { get; set; }
+        public int InclGlobBrok { get; set; }
 
         [DataMember]
-        public string IncludeBF { get; set; }
+        public int IncludeBF { get; set; }
 
         [DataMember]
-        public string InstitutionRateUpdate { get; set; }
+        public int InstitutionRateUpdate { get; set; }
 
         [DataMember]
-        public string IntSettleChg { get; set; }
+        public int IntSettleChg { get; set; }
 
         [DataMember]
-        public string KycNumberOfDays { get; set; }
+        public int KycNumberOfDays { get; set; }
 
         [DataMember]
         public string LoginPassword { get; set; }
@@ -125,55 +125,55 @@ namespace Model
         public string LoginUser { get; set; }
 
         [DataMember]
-        public string MaxBrokAllowed { get; set; }
+        public int MaxBrokAllowed { get; set; }
 
         [DataMember]
-        public string NGLOBALSUBPOSTING { get; set; }
+        public int NGLOBALSUBPOSTING { get; set; }
 
         [DataMember]
-        public string NMFSTTDISPLAY { get; set; }
+        public int NMFSTTDISPLAY { get; set; }
 
         [DataMember]
-        public string NRUNLOTFORINSTITUTION { get; set; }
+        public int NRUNLOTFORINSTITUTION { get; set; }
 
         [DataMember]
-        public string OFFMarketChg { get; set; }
+        public int OFFMarketChg { get; set; }
 
         [DataMember]
         public string PANVerifAddr { get; set; }
 
         [DataMember]
-        public string PanCategoryWise { get; set; }
+        public int PanCategoryWise { get; set; }
 
         [DataMember]
-        public string PanCompulsory { get; set; }
+        public int PanCompulsory { get; set; }
 
         [DataMember]
-        public string PanConfirmation { get; set; }
+        public int PanConfirmation { get; set; }
 
         [DataMember]
-        public string PortNumber { get; set; }
+        public int PortNumber { get; set; }
 
         [DataMember]
-        public string PrintJournalVoucher { get; set; }
+        public int PrintJournalVoucher { get; set; }
 
         [DataMember]
-        public string PrintPaymentVoucher { get; set; }
+        public int PrintPaymentVoucher { get; set; }
 
         [DataMember]
-        public string PrintReceiptVoucher { get; set; }
+        public int PrintReceiptVoucher { get; set; }
 
         [DataMember]
-        public string ProMarkUp { get; set; }
+        public int ProMarkUp { get; set; }
 
         [DataMember]
-        public string RestrictAcctAccess { get; set; }
+        public int RestrictAcctAccess { get; set; }
 
         [DataMember]
-        public string RunSepForMut { get; set; }
+        public int RunSepForMut { get; set; }
 
         [DataMember]
-        public string RunTurnForInstitution { get; set; }
+        public int RunTurnForInstitution { get; set; }
 
         [DataMember]
         public string SMTPLoginName { get; set; }
@@ -182,52 +182,52 @@ namespace Model
         public string SMTPLoginPassword { get; set; }
 
         [DataMember]
-        public string SMTPPortNumber { get; set; }
+        public int SMTPPortNumber { get; set; }
 
         [DataMember]
         public string SMTPServer { get; set; }
 
         [DataMember]
-        public string SplitSpanMVM { get; set; }
+        public int SplitSpanMVM { get; set; }
 
         [DataMember]
-        public string StateStampCharges { get; set; }
+        public int StateStampCharges { get; set; }
 
         [DataMember]
-        public string ThirdPartyCheque { get; set; }
+        public int ThirdPartyCheque { get; set; }
 
         [DataMember]
-        public string TurnBrokMinimum { get; set; }
+        public int TurnBrokMinimum { get; set; }
 
         [DataMember]
-        public string UnrealizedCredit { get; set; }
+        public int UnrealizedCredit { get; set; }
 
         [DataMember]
-        public string UseInLDFTPTransfer { get; set; }
+        public int UseInLDFTPTransfer { get; set; }
 
         [DataMember]
-        public string UsePanAsPassword { get; set; }
+        public int UsePanAsPassword { get; set; }
 
         [DataMember]
-        public string dClientValidCutoffdate { get; set; }
+        public DateTime dClientValidCutoffdate { get; set; }
 
         [DataMember]
-        public string nAllowOtherIncomeinmis { get; set; }
+        public int nAllowOtherIncomeinmis { get; set; }
 
         [DataMember]
-        public string nCclposting { get; set; }
+        public int nCclposting { get; set; }
 
         [DataMember]
-        public string nJvsegment { get; set; }
+        public int nJvsegment { get; set; }
 
         [DataMember]
-        public string nMultiDPOTP { get; set; }
+        public int nMultiDPOTP { get; set; }
 
         [DataMember]
-        public string nTdspercentage { get; set; }
+        public int nTdspercentage { get; set; }
 
         [DataMember]
-        public string nTplus2ageing { get; set; }
+        public int nTplus2ageing { get; set; }
 
         [DataMember]
         public string Cqrcodeprovider { get; set; }

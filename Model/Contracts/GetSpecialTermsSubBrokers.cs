@@ -8,7 +8,7 @@ namespace Model
     public class GetSpecialTermsSubBrokers
     {
         [DataMember]
-        public string FUTYPE2 { get; set; }
+        public bool FUTYPE2 { get; set; }
 
         [DataMember]
         public string SCODE { get; set; }
@@ -23,46 +23,46 @@ namespace Model
         public string SCODE3 { get; set; }
 
         [DataMember]
-        public string DSTYPE { get; set; }
+        public bool DSTYPE { get; set; }
 
         [DataMember]
-        public string DSTYPE1 { get; set; }
+        public bool DSTYPE1 { get; set; }
 
         [DataMember]
-        public string DSTYPE2 { get; set; }
+        public bool DSTYPE2 { get; set; }
 
         [DataMember]
-        public string DSTYPE3 { get; set; }
+        public bool DSTYPE3 { get; set; }
 
         [DataMember]
-        public string FUTYPE { get; set; }
+        public bool FUTYPE { get; set; }
 
         [DataMember]
-        public string FUTYPE1 { get; set; }
+        public bool FUTYPE1 { get; set; }
 
         [DataMember]
-        public string OPTYPE { get; set; }
+        public bool OPTYPE { get; set; }
 
         [DataMember]
-        public string OPTYPE1 { get; set; }
+        public bool OPTYPE1 { get; set; }
 
         [DataMember]
-        public string OPTYPE2 { get; set; }
+        public bool OPTYPE2 { get; set; }
 
         [DataMember]
-        public string OPTYPE3 { get; set; }
+        public bool OPTYPE3 { get; set; }
 
         [DataMember]
-        public string RATETYPE { get; set; }
+        public bool RATETYPE { get; set; }
 
         [DataMember]
-        public string RATETYPE1 { get; set; }
+        public bool RATETYPE1 { get; set; }
 
         [DataMember]
-        public string RATETYPE2 { get; set; }
+        public bool RATETYPE2 { get; set; }
 
         [DataMember]
-        public string RATETYPE3 { get; set; }
+        public bool RATETYPE3 { get; set; }
 
         [DataMember]
         public string SNAME { get; set; }

@@ -8,33 +8,33 @@ namespace Model
     public class GetTurnOverBrokerageDetails
     {
         [DataMember]
-        public string BROKRATE { get; set; }
+        public double BROKRATE { get; set; }
 
         [DataMember]
         public string BROKRS { get; set; }
 
         [DataMember]
-        public string DBROKRATE { get; set; }
+        public double DBROKRATE { get; set; }
 
         [DataMember]
         public string DBROKRS { get; set; }
 
         [DataMember]
-        public string DELIVERYSHAREPER { get; set; }
+        public double DELIVERYSHAREPER { get; set; }
 
         [DataMember]
         public string DELRSORPER { get; set; }
 
         [DataMember]
-        public string ENDRS { get; set; }
+        public double ENDRS { get; set; }
 
         [DataMember]
-        public string JOBBINGSHAREPER { get; set; }
+        public double JOBBINGSHAREPER { get; set; }
 
         [DataMember]
         public string JOBRSORPER { get; set; }
 
         [DataMember]
-        public string STARTS { get; set; }
+        public double STARTS { get; set; }
     }
 }

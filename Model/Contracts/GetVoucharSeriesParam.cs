@@ -44,9 +44,9 @@ namespace Model
         public string ICUSERACTION { get; set; }
 
         [DataMember]
-        public string INLASTSERIESNUMBER { get; set; }
+        public int INLASTSERIESNUMBER { get; set; }
 
         [DataMember]
-        public string INSERIESCORRELATE { get; set; }
+        public int INSERIESCORRELATE { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string CZOCODE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string CZONAME { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string CNARRATIONLINE1 { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public double NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string CFIRSTEXCHANGE { get; set; }
@@ -41,27 +41,27 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string DTRANSACTIONDATE { get; set; }
+        public DateTime DTRANSACTIONDATE { get; set; }
 
         [DataMember]
-        public string NBLOCKAMOUNT { get; set; }
+        public double NBLOCKAMOUNT { get; set; }
 
         [DataMember]
-        public string NIGNOREBILLTOBILL { get; set; }
+        public int NIGNOREBILLTOBILL { get; set; }
 
         [DataMember]
-        public string NINCLUDEMARGIN { get; set; }
+        public int NINCLUDEMARGIN { get; set; }
 
         [DataMember]
-        public string NONESIDECREDIT { get; set; }
+        public int NONESIDECREDIT { get; set; }
 
         [DataMember]
-        public string NORDERPREFERENCE { get; set; }
+        public int NORDERPREFERENCE { get; set; }
 
         [DataMember]
-        public string NPRODUCTSELECTION { get; set; }
+        public int NPRODUCTSELECTION { get; set; }
 
         [DataMember]
-        public string inignoreinactiveclient { get; set; }
+        public int inignoreinactiveclient { get; set; }
     }
 }

@@ -20,10 +20,10 @@ namespace Model
         public string NPRODUCTSELECTION { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
-        public string nSelect { get; set; }
+        public bool nSelect { get; set; }
 
         [DataMember]
         public string NPRODUCTCODE { get; set; }

@@ -26,25 +26,25 @@ namespace Model
         public string CEXCHCODE { get; set; }
 
         [DataMember]
-        public string NHOLDQUANTITY { get; set; }
+        public double NHOLDQUANTITY { get; set; }
 
         [DataMember]
-        public string NRELEASEQUANTITY { get; set; }
+        public double NRELEASEQUANTITY { get; set; }
 
         [DataMember]
-        public string NSETTLEMENT { get; set; }
+        public double NSETTLEMENT { get; set; }
 
         [DataMember]
         public string cCusaBooktypecode { get; set; }
 
         [DataMember]
-        public string nCusaVallan { get; set; }
+        public int nCusaVallan { get; set; }
 
         [DataMember]
-        public string NQUANTITYGIVEN { get; set; }
+        public int NQUANTITYGIVEN { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string CCLIENTDPCODE { get; set; }
@@ -53,6 +53,6 @@ namespace Model
         public string CCLIENTDPID { get; set; }
 
         [DataMember]
-        public string _SEL { get; set; }
+        public bool _SEL { get; set; }
     }
 }

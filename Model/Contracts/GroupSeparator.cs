@@ -8,9 +8,9 @@ namespace Model
     public class GroupSeparator
     {
         [DataMember]
-        public string Height { get; set; }
+        public int Height { get; set; }
 
         [DataMember]
-        public string VerticalAlignment { get; set; }
+        public object VerticalAlignment { get; set; }
     }
 }

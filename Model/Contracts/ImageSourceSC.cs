@@ -8,7 +8,7 @@ namespace Model
     public class ImageSourceSC
     {
         [DataMember]
-        public string Id { get; set; }
+        public int Id { get; set; }
 
         [DataMember]
         public string ImageData { get; set; }

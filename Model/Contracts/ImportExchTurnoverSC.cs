@@ -14,13 +14,13 @@ namespace Model
         public string EXCHANGECODE { get; set; }
 
         [DataMember]
-        public string NSELECT { get; set; }
+        public bool NSELECT { get; set; }
 
         [DataMember]
         public string STATUS { get; set; }
 
         [DataMember]
-        public string DOWNLOADDATE { get; set; }
+        public DateTime DOWNLOADDATE { get; set; }
 
         [DataMember]
         public string OPERATIONCODE { get; set; }

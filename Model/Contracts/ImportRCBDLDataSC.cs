@@ -8,6 +8,6 @@ namespace Model
     public class ImportRCBDLDataSC
     {
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public int NQUANTITY { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class ImportRequest
     {
         [DataMember]
-        public string Amount { get; set; }
+        public double Amount { get; set; }
 
         [DataMember]
         public string ChequeNo { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string NewStatus { get; set; }
 
         [DataMember]
-        public string ReferenceNo { get; set; }
+        public int ReferenceNo { get; set; }
 
         [DataMember]
         public string Remarks { get; set; }

@@ -32,22 +32,22 @@ namespace Model
         public string tcStartclientname { get; set; }
 
         [DataMember]
-        public string NPrintBullBear { get; set; }
+        public int NPrintBullBear { get; set; }
 
         [DataMember]
         public string NPrintNetOSSumm { get; set; }
 
         [DataMember]
-        public string NPrintSripSpan { get; set; }
+        public int NPrintSripSpan { get; set; }
 
         [DataMember]
         public string NPrintTrans { get; set; }
 
         [DataMember]
-        public string tnOnlyApproved { get; set; }
+        public int tnOnlyApproved { get; set; }
 
         [DataMember]
-        public string tnOnlyliquid { get; set; }
+        public int tnOnlyliquid { get; set; }
 
         [DataMember]
         public string tcBackend { get; set; }
@@ -95,33 +95,33 @@ namespace Model
         public string tcSubstring { get; set; }
 
         [DataMember]
-        public string tdIlliquiddate { get; set; }
+        public DateTime tdIlliquiddate { get; set; }
 
         [DataMember]
-        public string tdMarketdate { get; set; }
+        public DateTime tdMarketdate { get; set; }
 
         [DataMember]
-        public string tdPreviousdate { get; set; }
+        public DateTime tdPreviousdate { get; set; }
 
         [DataMember]
-        public string tdTransactiondate { get; set; }
+        public DateTime tdTransactiondate { get; set; }
 
         [DataMember]
-        public string tlGlobalos { get; set; }
+        public bool tlGlobalos { get; set; }
 
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public int tnAngleselection { get; set; }
 
         [DataMember]
-        public string tnMarkethistory { get; set; }
+        public int tnMarkethistory { get; set; }
 
         [DataMember]
-        public string tlScreenOutput { get; set; }
+        public bool tlScreenOutput { get; set; }
 
         [DataMember]
-        public string NPAGEBREAK { get; set; }
+        public int NPAGEBREAK { get; set; }
 
         [DataMember]
-        public string tnOnlyfostocks { get; set; }
+        public int tnOnlyfostocks { get; set; }
     }
 }

@@ -44,7 +44,7 @@ namespace Model
         public string CCLIENTNAME { get; set; }
 
         [DataMember]
-        public string DTRANSFERDATE { get; set; }
+        public DateTime? DTRANSFERDATE { get; set; }
 
         [DataMember]
         public string NGIVQTY { get; set; }

@@ -8,13 +8,13 @@ namespace Model
     public class InsertStockTransferparam
     {
         [DataMember]
-        public string Qty { get; set; }
+        public double? Qty { get; set; }
 
         [DataMember]
-        public string TransDate { get; set; }
+        public DateTime? TransDate { get; set; }
 
         [DataMember]
-        public string SelectedBseEXchItem { get; set; }
+        public getSettlementMaster SelectedBseEXchItem { get; set; }
 
         [DataMember]
         public string Trasdt { get; set; }

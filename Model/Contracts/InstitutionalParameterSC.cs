@@ -8,12 +8,12 @@ namespace Model
     public class InstitutionalParameterSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string InstPageBreak { get; set; }
 
         [DataMember]
-        public string Nmarginalclient { get; set; }
+        public int Nmarginalclient { get; set; }
     }
 }

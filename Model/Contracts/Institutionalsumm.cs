@@ -29,7 +29,7 @@ namespace Model
         public string icContract { get; set; }
 
         [DataMember]
-        public string inInstMark { get; set; }
+        public int inInstMark { get; set; }
 
         [DataMember]
         public string icBuysell { get; set; }
@@ -68,10 +68,10 @@ namespace Model
         public string icTurnbrok { get; set; }
 
         [DataMember]
-        public string inQuantity { get; set; }
+        public int inQuantity { get; set; }
 
         [DataMember]
-        public string inTotbrok { get; set; }
+        public double inTotbrok { get; set; }
 
         [DataMember]
         public string icBrincdec { get; set; }
@@ -95,7 +95,7 @@ namespace Model
         public string ininstlot { get; set; }
 
         [DataMember]
-        public string nPassonlotwise { get; set; }
+        public int nPassonlotwise { get; set; }
 
         [DataMember]
         public string cCTCLterminalid { get; set; }
@@ -152,10 +152,10 @@ namespace Model
         public string icTrdcont { get; set; }
 
         [DataMember]
-        public string inMarketrat { get; set; }
+        public int inMarketrat { get; set; }
 
         [DataMember]
-        public string inRoundamt { get; set; }
+        public double inRoundamt { get; set; }
 
         [DataMember]
         public string ExchSebiregnnumber { get; set; }
@@ -386,9 +386,9 @@ namespace Model
         public string cClearexchcode { get; set; }
 
         [DataMember]
-        public string nClearvallan { get; set; }
+        public int nClearvallan { get; set; }
 
         [DataMember]
-        public string nExLotQuantity { get; set; }
+        public double nExLotQuantity { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string CFIRMNUM { get; set; }
 
         [DataMember]
-        public string NSELECT { get; set; }
+        public bool NSELECT { get; set; }
 
         [DataMember]
         public string CNARRATION1 { get; set; }

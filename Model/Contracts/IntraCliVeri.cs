@@ -8,7 +8,7 @@ namespace Model
     public class IntraCliVeri
     {
         [DataMember]
-        public string NSELECT { get; set; }
+        public bool NSELECT { get; set; }
 
         [DataMember]
         public string cProcessedApprovedBy { get; set; }
@@ -32,6 +32,6 @@ namespace Model
         public string CLIENTCODE { get; set; }
 
         [DataMember]
-        public string NAMOUNTREQ { get; set; }
+        public double NAMOUNTREQ { get; set; }
     }
 }

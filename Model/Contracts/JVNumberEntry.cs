@@ -8,12 +8,12 @@ namespace Model
     public class JVNumberEntry
     {
         [DataMember]
-        public string JVDate { get; set; }
+        public DateTime JVDate { get; set; }
 
         [DataMember]
         public string JVNumber { get; set; }
 
         [DataMember]
-        public string Number { get; set; }
+        public int Number { get; set; }
     }
 }

@@ -7,8 +7,11 @@ namespace Model
     [DataContract]
     public enum JobType
     {
-        [EnumMember] RemittanceReportAuto1,
-        [EnumMember] RemittanceReportAuto2,
-        [EnumMember] UKProc
+        [EnumMember]
+        RemittanceReportAuto1,
+        [EnumMember]
+        RemittanceReportAuto2,
+        [EnumMember]
+        UKProc
     }
 }

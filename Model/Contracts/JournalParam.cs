@@ -8,7 +8,7 @@ namespace Model
     public class JournalParam
     {
         [DataMember]
-        public string bImage { get; set; }
+        public byte[] bImage { get; set; }
 
         [DataMember]
         public string bPdf { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string CHSNSACCODE { get; set; }
 
         [DataMember]
-        public string Income { get; set; }
+        public int Income { get; set; }
 
         [DataMember]
         public string OptionType { get; set; }

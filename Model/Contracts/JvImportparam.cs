@@ -35,7 +35,7 @@ namespace Model
         public string cVoucherNumber { get; set; }
 
         [DataMember]
-        public string dVoucherDate { get; set; }
+        public DateTime dVoucherDate { get; set; }
 
         [DataMember]
         public string CGST { get; set; }
@@ -53,6 +53,6 @@ namespace Model
         public string cOption { get; set; }
 
         [DataMember]
-        public string nAplyCGST { get; set; }
+        public int nAplyCGST { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class KraClientDetailsIISC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string COtherbillno { get; set; }

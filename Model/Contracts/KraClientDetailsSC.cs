@@ -23,7 +23,7 @@ namespace Model
         public string Centitycode { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string CCoraddressproofcode { get; set; }
@@ -77,7 +77,7 @@ namespace Model
         public string Cplaceofincorporation { get; set; }
 
         [DataMember]
-        public string dtbusinessdt { get; set; }
+        public DateTime? dtbusinessdt { get; set; }
 
         [DataMember]
         public string CCoraddressproofdesc { get; set; }
@@ -86,7 +86,7 @@ namespace Model
         public string CFatherSpouseCode { get; set; }
 
         [DataMember]
-        public string CPoliticalRelation { get; set; }
+        public bool CPoliticalRelation { get; set; }
 
         [DataMember]
         public string CPreFix { get; set; }

@@ -11,13 +11,13 @@ namespace Model
         public string LayoutName { get; set; }
 
         [DataMember]
-        public string LayoutStream { get; set; }
+        public byte[] LayoutStream { get; set; }
 
         [DataMember]
         public string cSoftwaretype { get; set; }
 
         [DataMember]
-        public string NReportCode { get; set; }
+        public int NReportCode { get; set; }
 
         [DataMember]
         public string Status { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string LayoutName { get; set; }
 
         [DataMember]
-        public string NReportCode { get; set; }
+        public int NReportCode { get; set; }
 
         [DataMember]
         public string LCDefault { get; set; }

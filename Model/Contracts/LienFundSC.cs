@@ -11,7 +11,7 @@ namespace Model
         public string CBOOKTYPECODE { get; set; }
 
         [DataMember]
-        public string NSELECT { get; set; }
+        public bool NSELECT { get; set; }
 
         [DataMember]
         public string CEXCHCODE { get; set; }

@@ -17,15 +17,15 @@ namespace Model
         public string cBendpcode { get; set; }
 
         [DataMember]
-        public string dBenPosdt { get; set; }
+        public DateTime dBenPosdt { get; set; }
 
         [DataMember]
-        public string dDivdate { get; set; }
+        public DateTime dDivdate { get; set; }
 
         [DataMember]
-        public string nBenpos { get; set; }
+        public double nBenpos { get; set; }
 
         [DataMember]
-        public string nDivrate { get; set; }
+        public double nDivrate { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class Liquidation
     {
         [DataMember]
-        public string CFOOTERBLOB { get; set; }
+        public byte[] CFOOTERBLOB { get; set; }
 
         [DataMember]
         public string CLETTERNAME { get; set; }

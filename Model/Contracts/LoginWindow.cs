@@ -5,18 +5,23 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class LoginWindow
+    public class LoginWindow : IDisposable
     {
         [DataMember]
-        public string Background { get; set; }
+        public object Background { get; set; }
 
         [DataMember]
         public string LoginBox { get; set; }
 
         [DataMember]
-        public string Margin { get; set; }
+        public object Margin { get; set; }
 
         [DataMember]
         public string PageStack { get; set; }
+
+        /// <summary>Holds no resources; the callers dispose it when they are done with it.</summary>
+        public void Dispose()
+        {
+        }
     }
 }

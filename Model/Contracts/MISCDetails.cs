@@ -8,19 +8,19 @@ namespace Model
     public class MISCDetails
     {
         [DataMember]
-        public string lstParam { get; set; }
+        public CashSegListParam lstParam { get; set; }
 
         [DataMember]
-        public string DFinEnddate { get; set; }
+        public DateTime DFinEnddate { get; set; }
 
         [DataMember]
-        public string DFinStdate { get; set; }
+        public DateTime DFinStdate { get; set; }
 
         [DataMember]
         public string cClientCode { get; set; }
 
         [DataMember]
-        public string nBatchnumber { get; set; }
+        public int nBatchnumber { get; set; }
 
         [DataMember]
         public string tcFirmFilter { get; set; }

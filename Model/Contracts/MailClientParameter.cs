@@ -8,7 +8,7 @@ namespace Model
     public class MailClientParameter
     {
         [DataMember]
-        public string FinancialYear { get; set; }
+        public int FinancialYear { get; set; }
 
         [DataMember]
         public string FirmName { get; set; }
@@ -17,10 +17,10 @@ namespace Model
         public string UserAction { get; set; }
 
         [DataMember]
-        public string jobType { get; set; }
+        public object[] jobType { get; set; }
 
         [DataMember]
-        public string JobName { get; set; }
+        public object[] JobName { get; set; }
 
         [DataMember]
         public string JobStartTime { get; set; }
@@ -32,6 +32,6 @@ namespace Model
         public string TempUrl { get; set; }
 
         [DataMember]
-        public string TransReportDate { get; set; }
+        public DateTime TransReportDate { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class MannualBankReco
     {
         [DataMember]
-        public string NBANKRECO { get; set; }
+        public int NBANKRECO { get; set; }
 
         [DataMember]
         public string NOLDBANKRECO { get; set; }

@@ -8,6 +8,6 @@ namespace Model
     public class MannualBankRecoParam
     {
         [DataMember]
-        public string IsCheckAll { get; set; }
+        public bool IsCheckAll { get; set; }
     }
 }

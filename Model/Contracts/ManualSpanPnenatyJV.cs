@@ -8,7 +8,7 @@ namespace Model
     public class ManualSpanPnenatyJV
     {
         [DataMember]
-        public string Nselect { get; set; }
+        public bool Nselect { get; set; }
 
         [DataMember]
         public string Exchange { get; set; }

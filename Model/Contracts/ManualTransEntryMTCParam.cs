@@ -8,25 +8,25 @@ namespace Model
     public class ManualTransEntryMTCParam
     {
         [DataMember]
-        public string NFINALRATE { get; set; }
+        public int NFINALRATE { get; set; }
 
         [DataMember]
-        public string NORIGINALFINALRATE { get; set; }
+        public double NORIGINALFINALRATE { get; set; }
 
         [DataMember]
         public string COPTIONTYPE { get; set; }
 
         [DataMember]
-        public string NMARKETRATE { get; set; }
+        public int NMARKETRATE { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public int NQUANTITY { get; set; }
 
         [DataMember]
         public string COLDCLIENTID { get; set; }
 
         [DataMember]
-        public string NDISPLAYQTY { get; set; }
+        public int NDISPLAYQTY { get; set; }
 
         [DataMember]
         public string CBRCODE { get; set; }
@@ -68,27 +68,27 @@ namespace Model
         public string CTRADINGMEMBERCODE { get; set; }
 
         [DataMember]
-        public string NAOPOFLAG { get; set; }
+        public int NAOPOFLAG { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string NSOLDBROKPERCONTRACT { get; set; }
+        public int NSOLDBROKPERCONTRACT { get; set; }
 
         [DataMember]
-        public string NSOLDFINALRATE { get; set; }
+        public int NSOLDFINALRATE { get; set; }
 
         [DataMember]
-        public string NSTRIKEPRICE { get; set; }
+        public int NSTRIKEPRICE { get; set; }
 
         [DataMember]
-        public string nLotquantity { get; set; }
+        public int nLotquantity { get; set; }
 
         [DataMember]
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string NBROKPERCONTRACT { get; set; }
+        public int NBROKPERCONTRACT { get; set; }
     }
 }

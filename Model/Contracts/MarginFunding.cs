@@ -8,10 +8,10 @@ namespace Model
     public class MarginFunding
     {
         [DataMember]
-        public string NADHOCCHARGES { get; set; }
+        public double NADHOCCHARGES { get; set; }
 
         [DataMember]
-        public string NCRAPPROVED { get; set; }
+        public double NCRAPPROVED { get; set; }
 
         [DataMember]
         public string CMODEOFTRANSFER { get; set; }
@@ -20,18 +20,18 @@ namespace Model
         public string NCRBAL { get; set; }
 
         [DataMember]
-        public string NAMTREQUEST { get; set; }
+        public double NAMTREQUEST { get; set; }
 
         [DataMember]
         public string NSERVICETAX { get; set; }
 
         [DataMember]
-        public string NCRAPPROVEDWITHOUTADHOC { get; set; }
+        public int NCRAPPROVEDWITHOUTADHOC { get; set; }
 
         [DataMember]
         public string NTILLDATEBAL { get; set; }
 
         [DataMember]
-        public string lTaxable { get; set; }
+        public bool lTaxable { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string cPeriodicity { get; set; }
 
         [DataMember]
-        public string IsSelected { get; set; }
+        public bool IsSelected { get; set; }
 
         [DataMember]
         public string GEMultiplier { get; set; }
@@ -71,7 +71,7 @@ namespace Model
         public string TurnOverMultiplier { get; set; }
 
         [DataMember]
-        public string Check { get; set; }
+        public bool Check { get; set; }
 
         [DataMember]
         public string periodicity { get; set; }
@@ -176,7 +176,7 @@ namespace Model
         public string CCLIENTNAME { get; set; }
 
         [DataMember]
-        public string IsNewClient { get; set; }
+        public bool IsNewClient { get; set; }
 
         [DataMember]
         public string grossCheck { get; set; }

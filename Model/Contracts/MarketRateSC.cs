@@ -14,7 +14,7 @@ namespace Model
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string NMARKETRATE { get; set; }
+        public int NMARKETRATE { get; set; }
 
         [DataMember]
         public string NHAIRCUT { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string ICommand { get; set; }
 
         [DataMember]
-        public string IsAuthorised { get; set; }
+        public bool IsAuthorised { get; set; }
 
         [DataMember]
         public string Name { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class MenuRolSC
     {
         [DataMember]
-        public string AccessFlag { get; set; }
+        public int AccessFlag { get; set; }
 
         [DataMember]
         public string granted_role { get; set; }

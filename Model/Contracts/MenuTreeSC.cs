@@ -14,7 +14,7 @@ namespace Model
         public string naspuniqueid { get; set; }
 
         [DataMember]
-        public string crestrict { get; set; }
+        public bool? crestrict { get; set; }
 
         [DataMember]
         public string CBACKGROUND { get; set; }
@@ -26,10 +26,10 @@ namespace Model
         public string TileTag { get; set; }
 
         [DataMember]
-        public string ctilesset { get; set; }
+        public bool ctilesset { get; set; }
 
         [DataMember]
-        public string myOpacity { get; set; }
+        public double myOpacity { get; set; }
 
         [DataMember]
         public string cAspopt { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string Cguardianmobile1 { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string Cguardianaddress1 { get; set; }

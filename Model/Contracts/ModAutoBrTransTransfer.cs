@@ -11,10 +11,10 @@ namespace Model
         public string RowState { get; set; }
 
         [DataMember]
-        public string NFINAL_RAT1 { get; set; }
+        public double NFINAL_RAT1 { get; set; }
 
         [DataMember]
-        public string NMARKETRATE { get; set; }
+        public double NMARKETRATE { get; set; }
 
         [DataMember]
         public string CBUYSELL { get; set; }
@@ -26,13 +26,13 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public decimal NQUANTITY { get; set; }
 
         [DataMember]
-        public string ORIGNALNFINAL_RAT1 { get; set; }
+        public double ORIGNALNFINAL_RAT1 { get; set; }
 
         [DataMember]
-        public string NTRADEABLELOT { get; set; }
+        public int NTRADEABLELOT { get; set; }
 
         [DataMember]
         public string NBROKPERCONTRACT { get; set; }
@@ -53,7 +53,7 @@ namespace Model
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string NGENERALDENOMINATOR { get; set; }
+        public double NGENERALDENOMINATOR { get; set; }
 
         [DataMember]
         public string NGENERALNUMERATOR { get; set; }
@@ -83,7 +83,7 @@ namespace Model
         public string NBASEUNIT { get; set; }
 
         [DataMember]
-        public string NPRICEDENOMINATOR { get; set; }
+        public double NPRICEDENOMINATOR { get; set; }
 
         [DataMember]
         public string NPRICENUMERATOR { get; set; }
@@ -92,7 +92,7 @@ namespace Model
         public string NTRANSACTION { get; set; }
 
         [DataMember]
-        public string nLotQuantity { get; set; }
+        public decimal nLotQuantity { get; set; }
 
         [DataMember]
         public string CBOOKTYPE { get; set; }
@@ -140,7 +140,7 @@ namespace Model
         public string NSUBTRANSACTION { get; set; }
 
         [DataMember]
-        public string NREPLACEPRODCODE { get; set; }
+        public int NREPLACEPRODCODE { get; set; }
 
         [DataMember]
         public string CNET4 { get; set; }

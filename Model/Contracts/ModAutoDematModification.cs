@@ -59,6 +59,6 @@ namespace Model
         public string CTRANSFERFLAG { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
     }
 }

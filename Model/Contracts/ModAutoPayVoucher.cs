@@ -11,12 +11,12 @@ namespace Model
         public string RowState { get; set; }
 
         [DataMember]
-        public string NVOUAMOUNT { get; set; }
+        public int NVOUAMOUNT { get; set; }
 
         [DataMember]
-        public string NVOUAMOUNTACTUAL { get; set; }
+        public int NVOUAMOUNTACTUAL { get; set; }
 
         [DataMember]
-        public string NAPPROVEDADHOC { get; set; }
+        public int NAPPROVEDADHOC { get; set; }
     }
 }

@@ -14,16 +14,16 @@ namespace Model
         public string CCLIENTNAME { get; set; }
 
         [DataMember]
-        public string RowNo { get; set; }
+        public int RowNo { get; set; }
 
         [DataMember]
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public double NQUANTITY { get; set; }
 
         [DataMember]
-        public string NMARKETRATE { get; set; }
+        public double NMARKETRATE { get; set; }
 
         [DataMember]
         public string SplitFlag { get; set; }
@@ -38,18 +38,24 @@ namespace Model
         public string CTERMINAL { get; set; }
 
         [DataMember]
-        public string NENABLEEDITING { get; set; }
+        public int NENABLEEDITING { get; set; }
 
         [DataMember]
-        public string NFINALRATE { get; set; }
+        public double NFINALRATE { get; set; }
 
         [DataMember]
         public string CBRCODE { get; set; }
 
         [DataMember]
-        public string NBROKPERCONTRACT { get; set; }
+        public double NBROKPERCONTRACT { get; set; }
 
         [DataMember]
-        public string NORIGFINALRATE { get; set; }
+        public double NORIGFINALRATE { get; set; }
+
+        /// <summary>A copy of this row, with the same values.</summary>
+        public ModAutoUploadResponse copyListObject()
+        {
+            return (ModAutoUploadResponse)MemberwiseClone();
+        }
     }
 }

@@ -14,22 +14,22 @@ namespace Model
         public string broker_id_sell3 { get; set; }
 
         [DataMember]
-        public string brokerage10c2 { get; set; }
+        public double brokerage10c2 { get; set; }
 
         [DataMember]
-        public string btt10c2 { get; set; }
+        public double btt10c2 { get; set; }
 
         [DataMember]
         public string buy_sell1 { get; set; }
 
         [DataMember]
-        public string buying_contract_no6 { get; set; }
+        public int buying_contract_no6 { get; set; }
 
         [DataMember]
-        public string cds_fees8c2 { get; set; }
+        public double cds_fees8c2 { get; set; }
 
         [DataMember]
-        public string client_prefix10 { get; set; }
+        public int client_prefix10 { get; set; }
 
         [DataMember]
         public string client_suffix2 { get; set; }
@@ -38,22 +38,22 @@ namespace Model
         public string company_id4 { get; set; }
 
         [DataMember]
-        public string cse_fees8c2 { get; set; }
+        public double cse_fees8c2 { get; set; }
 
         [DataMember]
         public string execution_id16 { get; set; }
 
         [DataMember]
-        public string foreign_flag1 { get; set; }
+        public int foreign_flag1 { get; set; }
 
         [DataMember]
-        public string government_cess10c2 { get; set; }
+        public double government_cess10c2 { get; set; }
 
         [DataMember]
-        public string interest_on_debt10c2 { get; set; }
+        public double interest_on_debt10c2 { get; set; }
 
         [DataMember]
-        public string joint_ac_no2 { get; set; }
+        public int joint_ac_no2 { get; set; }
 
         [DataMember]
         public string lot_type3 { get; set; }
@@ -68,31 +68,31 @@ namespace Model
         public string participant_id3 { get; set; }
 
         [DataMember]
-        public string price8c2 { get; set; }
+        public double price8c2 { get; set; }
 
         [DataMember]
-        public string quantity10 { get; set; }
+        public int quantity10 { get; set; }
 
         [DataMember]
-        public string sec_cess10c2 { get; set; }
+        public double sec_cess10c2 { get; set; }
 
         [DataMember]
-        public string selling_contract_no6 { get; set; }
+        public int selling_contract_no6 { get; set; }
 
         [DataMember]
-        public string stamp_duty10c2 { get; set; }
+        public double stamp_duty10c2 { get; set; }
 
         [DataMember]
-        public string status2 { get; set; }
+        public int status2 { get; set; }
 
         [DataMember]
         public string sub_type4 { get; set; }
 
         [DataMember]
-        public string tax_flag1 { get; set; }
+        public int tax_flag1 { get; set; }
 
         [DataMember]
-        public string trade_date10 { get; set; }
+        public DateTime trade_date10 { get; set; }
 
         [DataMember]
         public string trade_time8 { get; set; }

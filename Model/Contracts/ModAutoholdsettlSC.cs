@@ -8,15 +8,15 @@ namespace Model
     public class ModAutoholdsettlSC
     {
         [DataMember]
-        public string NSALEQTY1 { get; set; }
+        public int NSALEQTY1 { get; set; }
 
         [DataMember]
-        public string NSALEQTY2 { get; set; }
+        public int NSALEQTY2 { get; set; }
 
         [DataMember]
-        public string NSALEQTY3 { get; set; }
+        public int NSALEQTY3 { get; set; }
 
         [DataMember]
-        public string NRETAINQTY { get; set; }
+        public double NRETAINQTY { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class ModBankSumParamSC
     {
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public List<int> tnAngleselection { get; set; }
 
         [DataMember]
         public string tcCsvName { get; set; }
@@ -29,7 +29,7 @@ namespace Model
         public string tdMarketdate { get; set; }
 
         [DataMember]
-        public string tnIncludebenmarginaccount { get; set; }
+        public int tnIncludebenmarginaccount { get; set; }
 
         [DataMember]
         public string tcClearingcode { get; set; }
@@ -56,13 +56,13 @@ namespace Model
         public string tdTransaction { get; set; }
 
         [DataMember]
-        public string tnInExAsVal { get; set; }
+        public int tnInExAsVal { get; set; }
 
         [DataMember]
-        public string tnMg13varfile { get; set; }
+        public int tnMg13varfile { get; set; }
 
         [DataMember]
-        public string tnUsevaluedate { get; set; }
+        public int tnUsevaluedate { get; set; }
 
         [DataMember]
         public string PreFinancialYear { get; set; }
@@ -122,75 +122,75 @@ namespace Model
         public string tdIssuedate { get; set; }
 
         [DataMember]
-        public string tnAdditionalpercentage { get; set; }
+        public double tnAdditionalpercentage { get; set; }
 
         [DataMember]
-        public string tnAutoPropFundAloc { get; set; }
+        public int tnAutoPropFundAloc { get; set; }
 
         [DataMember]
-        public string tnBodallocation { get; set; }
+        public int tnBodallocation { get; set; }
 
         [DataMember]
-        public string tnCorporatevaluation { get; set; }
+        public int tnCorporatevaluation { get; set; }
 
         [DataMember]
-        public string tnDaytodaypledge { get; set; }
+        public int tnDaytodaypledge { get; set; }
 
         [DataMember]
-        public string tnEquiteOrComm { get; set; }
+        public int tnEquiteOrComm { get; set; }
 
         [DataMember]
-        public string tnExcludePro { get; set; }
+        public int tnExcludePro { get; set; }
 
         [DataMember]
-        public string tnExcludebill { get; set; }
+        public int tnExcludebill { get; set; }
 
         [DataMember]
-        public string tnExcludecustodian { get; set; }
+        public int tnExcludecustodian { get; set; }
 
         [DataMember]
-        public string tnFundsamount { get; set; }
+        public double tnFundsamount { get; set; }
 
         [DataMember]
-        public string tnGrossDebtorsCreditors { get; set; }
+        public int tnGrossDebtorsCreditors { get; set; }
 
         [DataMember]
-        public string tnIgnoresubbroker { get; set; }
+        public int tnIgnoresubbroker { get; set; }
 
         [DataMember]
-        public string tnIncludeInstclient { get; set; }
+        public int tnIncludeInstclient { get; set; }
 
         [DataMember]
-        public string tnIncludeMtfcashcollateral { get; set; }
+        public int tnIncludeMtfcashcollateral { get; set; }
 
         [DataMember]
-        public string tnIncludebentopoolstk { get; set; }
+        public int tnIncludebentopoolstk { get; set; }
 
         [DataMember]
-        public string tnIncludecashcollateral { get; set; }
+        public int tnIncludecashcollateral { get; set; }
 
         [DataMember]
-        public string tnIncludeccpledgestocks { get; set; }
+        public int tnIncludeccpledgestocks { get; set; }
 
         [DataMember]
-        public string tnIncludemarginaccount { get; set; }
+        public int tnIncludemarginaccount { get; set; }
 
         [DataMember]
-        public string tnIncludemarginaccountSeg { get; set; }
+        public int tnIncludemarginaccountSeg { get; set; }
 
         [DataMember]
-        public string tnOnlyUccRegistered { get; set; }
+        public int tnOnlyUccRegistered { get; set; }
 
         [DataMember]
-        public string tnRecomade { get; set; }
+        public int tnRecomade { get; set; }
 
         [DataMember]
-        public string tnReconciledbalanceonly { get; set; }
+        public int tnReconciledbalanceonly { get; set; }
 
         [DataMember]
-        public string tnUseAgreementnumber { get; set; }
+        public int tnUseAgreementnumber { get; set; }
 
         [DataMember]
-        public string tnViewOnlyAloc { get; set; }
+        public int tnViewOnlyAloc { get; set; }
     }
 }

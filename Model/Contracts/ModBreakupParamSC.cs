@@ -11,13 +11,13 @@ namespace Model
         public string tcXmlFile { get; set; }
 
         [DataMember]
-        public string tnBeneficiaryTransfer { get; set; }
+        public int tnBeneficiaryTransfer { get; set; }
 
         [DataMember]
         public string tcOptiontyp { get; set; }
 
         [DataMember]
-        public string tnAutoAllocateqty { get; set; }
+        public int tnAutoAllocateqty { get; set; }
 
         [DataMember]
         public string tdDoExecutiondt { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string tdPayoutdate { get; set; }
 
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public int tnAngleselection { get; set; }
 
         [DataMember]
         public string StatusSelection { get; set; }
@@ -41,12 +41,12 @@ namespace Model
         public string tdTrnasferdate { get; set; }
 
         [DataMember]
-        public string tnCDSLgrosspayin { get; set; }
+        public int tnCDSLgrosspayin { get; set; }
 
         [DataMember]
-        public string tnNSDLgrosspayin { get; set; }
+        public int tnNSDLgrosspayin { get; set; }
 
         [DataMember]
-        public string tnNoOfCopies { get; set; }
+        public int tnNoOfCopies { get; set; }
     }
 }

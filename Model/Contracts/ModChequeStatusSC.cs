@@ -23,6 +23,6 @@ namespace Model
         public string CTHIRDSTATUS { get; set; }
 
         [DataMember]
-        public string NDEFAULT { get; set; }
+        public int NDEFAULT { get; set; }
     }
 }

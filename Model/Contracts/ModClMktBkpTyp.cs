@@ -11,7 +11,7 @@ namespace Model
         public string CFILENAME { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string CFILETYPE { get; set; }
@@ -23,7 +23,7 @@ namespace Model
         public string CEXCHANGE { get; set; }
 
         [DataMember]
-        public string DTRANDATE { get; set; }
+        public DateTime DTRANDATE { get; set; }
 
         [DataMember]
         public string CBOOKTYPE { get; set; }
@@ -38,7 +38,7 @@ namespace Model
         public string CBOOKTYPECODE { get; set; }
 
         [DataMember]
-        public string IsFileExists { get; set; }
+        public bool IsFileExists { get; set; }
 
         [DataMember]
         public string NSettlement { get; set; }

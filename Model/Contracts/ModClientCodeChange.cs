@@ -11,10 +11,10 @@ namespace Model
         public string CREMARKS { get; set; }
 
         [DataMember]
-        public string IsSent { get; set; }
+        public bool IsSent { get; set; }
 
         [DataMember]
-        public string DCHANGEDONEDATE { get; set; }
+        public DateTime DCHANGEDONEDATE { get; set; }
 
         [DataMember]
         public string COLDCLIENTCODE { get; set; }

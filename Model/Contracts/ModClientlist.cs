@@ -20,6 +20,6 @@ namespace Model
         public string tcSubstring { get; set; }
 
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public int tnAngleselection { get; set; }
     }
 }

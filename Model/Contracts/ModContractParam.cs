@@ -23,60 +23,60 @@ namespace Model
         public string tdVardate { get; set; }
 
         [DataMember]
-        public string tnAdditionalpercentage { get; set; }
+        public double tnAdditionalpercentage { get; set; }
 
         [DataMember]
-        public string tnAngleSelection { get; set; }
+        public int tnAngleSelection { get; set; }
 
         [DataMember]
-        public string tnClearbalance { get; set; }
+        public int tnClearbalance { get; set; }
 
         [DataMember]
-        public string tnClearstocks { get; set; }
+        public int tnClearstocks { get; set; }
 
         [DataMember]
-        public string tnCollatscripvalfactor { get; set; }
+        public int tnCollatscripvalfactor { get; set; }
 
         [DataMember]
-        public string tnDeductMargin { get; set; }
+        public int tnDeductMargin { get; set; }
 
         [DataMember]
-        public string tnExcludestockforshortage { get; set; }
+        public int tnExcludestockforshortage { get; set; }
 
         [DataMember]
-        public string tnFundedstockatcost { get; set; }
+        public int tnFundedstockatcost { get; set; }
 
         [DataMember]
-        public string tnIgnoreELM { get; set; }
+        public int tnIgnoreELM { get; set; }
 
         [DataMember]
-        public string tnIncludePoastock { get; set; }
+        public int tnIncludePoastock { get; set; }
 
         [DataMember]
-        public string tnManualvalfactor { get; set; }
+        public double tnManualvalfactor { get; set; }
 
         [DataMember]
-        public string tnMtfvalfactor { get; set; }
+        public int tnMtfvalfactor { get; set; }
 
         [DataMember]
-        public string tnPledgeenabled { get; set; }
+        public int tnPledgeenabled { get; set; }
 
         [DataMember]
-        public string tnRetaintiononvar { get; set; }
+        public int tnRetaintiononvar { get; set; }
 
         [DataMember]
-        public string tnRetaintionpercentage { get; set; }
+        public double tnRetaintionpercentage { get; set; }
 
         [DataMember]
-        public string tnRiskpercentage { get; set; }
+        public double tnRiskpercentage { get; set; }
 
         [DataMember]
         public string tnSebimtfProductcode { get; set; }
 
         [DataMember]
-        public string tnTransfermodeclearance { get; set; }
+        public int tnTransfermodeclearance { get; set; }
 
         [DataMember]
-        public string tnUseAgreementnumber { get; set; }
+        public int tnUseAgreementnumber { get; set; }
     }
 }

@@ -14,30 +14,30 @@ namespace Model
         public string DACKNOWLEDGEMENTDATE { get; set; }
 
         [DataMember]
-        public string NCANCELLED { get; set; }
+        public int NCANCELLED { get; set; }
 
         [DataMember]
-        public string NCONTRACTACKNOWLEDGE { get; set; }
+        public int NCONTRACTACKNOWLEDGE { get; set; }
 
         [DataMember]
-        public string NMARKET { get; set; }
+        public decimal NMARKET { get; set; }
 
         [DataMember]
-        public string NMARKETVALUE { get; set; }
+        public decimal NMARKETVALUE { get; set; }
 
         [DataMember]
-        public string NNETBROK { get; set; }
+        public decimal NNETBROK { get; set; }
 
         [DataMember]
-        public string NNETRATE { get; set; }
+        public decimal NNETRATE { get; set; }
 
         [DataMember]
-        public string NNETVALUE { get; set; }
+        public decimal NNETVALUE { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public decimal NQUANTITY { get; set; }
 
         [DataMember]
-        public string NTOTBROK { get; set; }
+        public decimal NTOTBROK { get; set; }
     }
 }

@@ -14,7 +14,7 @@ namespace Model
         public string OOWNCODE { get; set; }
 
         [DataMember]
-        public string NDOCUMENTNUMBER { get; set; }
+        public double NDOCUMENTNUMBER { get; set; }
 
         [DataMember]
         public string CDOCUMENTCONTENTS { get; set; }

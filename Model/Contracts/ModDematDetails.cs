@@ -11,10 +11,10 @@ namespace Model
         public string CCLIENTNAME { get; set; }
 
         [DataMember]
-        public string RowId { get; set; }
+        public int RowId { get; set; }
 
         [DataMember]
-        public string NSTKPICKUP { get; set; }
+        public double NSTKPICKUP { get; set; }
 
         [DataMember]
         public string CBGCOLOR { get; set; }
@@ -23,10 +23,10 @@ namespace Model
         public string CBRANCHCODE { get; set; }
 
         [DataMember]
-        public string NINDICATOR { get; set; }
+        public int NINDICATOR { get; set; }
 
         [DataMember]
-        public string nDeleteRecord { get; set; }
+        public int nDeleteRecord { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }

@@ -38,6 +38,6 @@ namespace Model
         public string NPERMITQTY { get; set; }
 
         [DataMember]
-        public string NTRFVALLAN { get; set; }
+        public long NTRFVALLAN { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class ModFEPreferenceDetails
     {
         [DataMember]
-        public string Check { get; set; }
+        public bool Check { get; set; }
 
         [DataMember]
         public string instrTemplateCode { get; set; }
@@ -17,55 +17,55 @@ namespace Model
         public string rowState { get; set; }
 
         [DataMember]
-        public string allowAutoSquareOff { get; set; }
+        public double allowAutoSquareOff { get; set; }
 
         [DataMember]
-        public string allowOnlySquareOff { get; set; }
+        public double allowOnlySquareOff { get; set; }
 
         [DataMember]
-        public string allowOrderShortSelling { get; set; }
+        public double allowOrderShortSelling { get; set; }
 
         [DataMember]
-        public string deliveryAllowed { get; set; }
+        public double deliveryAllowed { get; set; }
 
         [DataMember]
-        public string deliveryMarginPercent { get; set; }
+        public double deliveryMarginPercent { get; set; }
 
         [DataMember]
-        public string marginAllowed { get; set; }
+        public double marginAllowed { get; set; }
 
         [DataMember]
-        public string marginPercent { get; set; }
+        public double marginPercent { get; set; }
 
         [DataMember]
-        public string nAllowpoaQty { get; set; }
+        public int nAllowpoaQty { get; set; }
 
         [DataMember]
-        public string nCrforsale { get; set; }
+        public int nCrforsale { get; set; }
 
         [DataMember]
-        public string nStockforDelSell { get; set; }
+        public int nStockforDelSell { get; set; }
 
         [DataMember]
-        public string ownOrdersAllowed { get; set; }
+        public double ownOrdersAllowed { get; set; }
 
         [DataMember]
-        public string stopBying { get; set; }
+        public double stopBying { get; set; }
 
         [DataMember]
-        public string stopSelling { get; set; }
+        public double stopSelling { get; set; }
 
         [DataMember]
-        public string t2Percent { get; set; }
+        public double t2Percent { get; set; }
 
         [DataMember]
-        public string IsNewClient { get; set; }
+        public bool IsNewClient { get; set; }
 
         [DataMember]
         public string cTemplateCode { get; set; }
 
         [DataMember]
-        public string nAllowSqrofMarPos { get; set; }
+        public int nAllowSqrofMarPos { get; set; }
 
         [DataMember]
         public string clientCode { get; set; }
@@ -80,6 +80,6 @@ namespace Model
         public string cTemplateName { get; set; }
 
         [DataMember]
-        public string listInstrument { get; set; }
+        public List<ModFEInstrument> listInstrument { get; set; }
     }
 }

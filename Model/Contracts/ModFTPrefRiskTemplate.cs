@@ -8,40 +8,40 @@ namespace Model
     public class ModFTPrefRiskTemplate
     {
         [DataMember]
-        public string AgeingClient { get; set; }
+        public int AgeingClient { get; set; }
 
         [DataMember]
-        public string AuthorizationType { get; set; }
+        public int AuthorizationType { get; set; }
 
         [DataMember]
-        public string InitialMargin { get; set; }
+        public int InitialMargin { get; set; }
 
         [DataMember]
-        public string LasClient { get; set; }
+        public int LasClient { get; set; }
 
         [DataMember]
-        public string Margin { get; set; }
+        public int Margin { get; set; }
 
         [DataMember]
-        public string MarginPlus { get; set; }
+        public int MarginPlus { get; set; }
 
         [DataMember]
-        public string NPOABENEFIT { get; set; }
+        public int NPOABENEFIT { get; set; }
 
         [DataMember]
-        public string NriClient { get; set; }
+        public int NriClient { get; set; }
 
         [DataMember]
-        public string Ptst { get; set; }
+        public int Ptst { get; set; }
 
         [DataMember]
-        public string Applicable { get; set; }
+        public int Applicable { get; set; }
 
         [DataMember]
-        public string Commodity { get; set; }
+        public int Commodity { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string TemplateCode { get; set; }

@@ -11,46 +11,46 @@ namespace Model
         public string cTemplateCode { get; set; }
 
         [DataMember]
-        public string NALLOWAUTOSQUAREOFF { get; set; }
+        public double NALLOWAUTOSQUAREOFF { get; set; }
 
         [DataMember]
-        public string NALLOWDELORDERSHORTSELLING { get; set; }
+        public double NALLOWDELORDERSHORTSELLING { get; set; }
 
         [DataMember]
-        public string NALLOWEDPOAQTY { get; set; }
+        public int NALLOWEDPOAQTY { get; set; }
 
         [DataMember]
-        public string NALLOWONLYSQROFFORDERS { get; set; }
+        public double NALLOWONLYSQROFFORDERS { get; set; }
 
         [DataMember]
-        public string NCOLLSTOCKFORDELIVERYSELL { get; set; }
+        public int NCOLLSTOCKFORDELIVERYSELL { get; set; }
 
         [DataMember]
-        public string NDELIVERYALLOWED { get; set; }
+        public double NDELIVERYALLOWED { get; set; }
 
         [DataMember]
-        public string NDELIVERYMARGINPERCENTAGE { get; set; }
+        public double NDELIVERYMARGINPERCENTAGE { get; set; }
 
         [DataMember]
-        public string NINCLUDECREDITFORSALE { get; set; }
+        public int NINCLUDECREDITFORSALE { get; set; }
 
         [DataMember]
-        public string NMARGINALLOWED { get; set; }
+        public double NMARGINALLOWED { get; set; }
 
         [DataMember]
-        public string NMARGINPERCENT { get; set; }
+        public double NMARGINPERCENT { get; set; }
 
         [DataMember]
-        public string NOWNORDERSALLOWED { get; set; }
+        public double NOWNORDERSALLOWED { get; set; }
 
         [DataMember]
-        public string NSTOPBUYING { get; set; }
+        public double NSTOPBUYING { get; set; }
 
         [DataMember]
-        public string NSTOPSELLING { get; set; }
+        public double NSTOPSELLING { get; set; }
 
         [DataMember]
-        public string NT2TPERCENT { get; set; }
+        public double NT2TPERCENT { get; set; }
 
         [DataMember]
         public string instrTemplateCode { get; set; }

@@ -32,7 +32,7 @@ namespace Model
         public string nPincode { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string cNationalheadname { get; set; }

@@ -23,9 +23,9 @@ namespace Model
         public string CCLEARENTRIES { get; set; }
 
         [DataMember]
-        public string TotalVoucherAmount { get; set; }
+        public double TotalVoucherAmount { get; set; }
 
         [DataMember]
-        public string NVOUCHERAMT { get; set; }
+        public decimal NVOUCHERAMT { get; set; }
     }
 }

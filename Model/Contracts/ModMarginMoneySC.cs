@@ -32,7 +32,7 @@ namespace Model
         public string CCORRSTATE { get; set; }
 
         [DataMember]
-        public string ValueEdited { get; set; }
+        public bool ValueEdited { get; set; }
 
         [DataMember]
         public string CBOOKTYPE { get; set; }
@@ -47,13 +47,13 @@ namespace Model
         public string CCORRCOUNTRY { get; set; }
 
         [DataMember]
-        public string CChargecf { get; set; }
+        public bool CChargecf { get; set; }
 
         [DataMember]
-        public string NCLISTT { get; set; }
+        public double NCLISTT { get; set; }
 
         [DataMember]
-        public string dvalidupto { get; set; }
+        public DateTime dvalidupto { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }
@@ -68,7 +68,7 @@ namespace Model
         public string DTRANSACTIONDATE { get; set; }
 
         [DataMember]
-        public string NSTTDIFF { get; set; }
+        public int NSTTDIFF { get; set; }
 
         [DataMember]
         public string NTOTDIFF { get; set; }
@@ -95,16 +95,16 @@ namespace Model
         public string CCORRADDRESS3 { get; set; }
 
         [DataMember]
-        public string CCincludemtmmargin { get; set; }
+        public bool CCincludemtmmargin { get; set; }
 
         [DataMember]
-        public string CCpostmargintomarginaccount { get; set; }
+        public bool CCpostmargintomarginaccount { get; set; }
 
         [DataMember]
-        public string CCspanextra { get; set; }
+        public bool CCspanextra { get; set; }
 
         [DataMember]
-        public string CMarginsep { get; set; }
+        public bool CMarginsep { get; set; }
 
         [DataMember]
         public string CSTATENONINDIA { get; set; }
@@ -122,16 +122,16 @@ namespace Model
         public string NCORRPINCODE { get; set; }
 
         [DataMember]
-        public string NEXCHANGESTT { get; set; }
+        public int NEXCHANGESTT { get; set; }
 
         [DataMember]
         public string NPINCODE { get; set; }
 
         [DataMember]
-        public string NSETTLEMENT { get; set; }
+        public double NSETTLEMENT { get; set; }
 
         [DataMember]
-        public string NSTAMPDIFF { get; set; }
+        public int NSTAMPDIFF { get; set; }
 
         [DataMember]
         public string PAGER { get; set; }
@@ -149,6 +149,6 @@ namespace Model
         public string TEL3 { get; set; }
 
         [DataMember]
-        public string nbroktranno { get; set; }
+        public int nbroktranno { get; set; }
     }
 }

@@ -7,5 +7,13 @@ namespace Model
     [DataContract]
     public class ModMasterFileTransaction
     {
+        [DataMember]
+        public DateTime ENDTIME { get; set; }
+
+        [DataMember]
+        public DateTime STARTTIME { get; set; }
+
+        [DataMember]
+        public string TIMEINSECONDS { get; set; }
     }
 }

@@ -8,10 +8,10 @@ namespace Model
     public class ModMasterLabelSC
     {
         [DataMember]
-        public string NENDTO { get; set; }
+        public int NENDTO { get; set; }
 
         [DataMember]
-        public string NSTARTFROM { get; set; }
+        public int NSTARTFROM { get; set; }
 
         [DataMember]
         public string CDATATYPE { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class ModModifyPayDetails
     {
         [DataMember]
-        public string AcceptedAmount { get; set; }
+        public double AcceptedAmount { get; set; }
 
         [DataMember]
         public string AcceptedMode { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string Remark { get; set; }
 
         [DataMember]
-        public string Token { get; set; }
+        public int Token { get; set; }
 
         [DataMember]
         public string VoucherNumber { get; set; }

@@ -11,12 +11,12 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NSHORTDEMATSTK { get; set; }
+        public int NSHORTDEMATSTK { get; set; }
 
         [DataMember]
-        public string NSHORTPOASTOCK { get; set; }
+        public int NSHORTPOASTOCK { get; set; }
 
         [DataMember]
-        public string nReversecollateral { get; set; }
+        public int nReversecollateral { get; set; }
     }
 }

@@ -8,25 +8,25 @@ namespace Model
     public class ModNBFCtoSecurities
     {
         [DataMember]
-        public string NBFCFundTrasnferExchangeBalance { get; set; }
+        public short NBFCFundTrasnferExchangeBalance { get; set; }
 
         [DataMember]
-        public string FinancialUpto { get; set; }
+        public DateTime FinancialUpto { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime TransactionDate { get; set; }
 
         [DataMember]
         public string BankFormatToBeUsed { get; set; }
 
         [DataMember]
-        public string IgnorePaisa { get; set; }
+        public short IgnorePaisa { get; set; }
 
         [DataMember]
-        public string IncludeFutureAndOption { get; set; }
+        public short IncludeFutureAndOption { get; set; }
 
         [DataMember]
-        public string IncludeMarginAccount { get; set; }
+        public short IncludeMarginAccount { get; set; }
 
         [DataMember]
         public string NBFCFundTrasnferCBSeries { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string paymentRatio { get; set; }
 
         [DataMember]
-        public string limitAllowed { get; set; }
+        public int limitAllowed { get; set; }
 
         [DataMember]
         public string limitSanctioned { get; set; }

@@ -35,12 +35,12 @@ namespace Model
         public string tcScripfilter { get; set; }
 
         [DataMember]
-        public string tlBrowsedata { get; set; }
+        public bool tlBrowsedata { get; set; }
 
         [DataMember]
-        public string tlIncludebf { get; set; }
+        public bool tlIncludebf { get; set; }
 
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public int tnAngleselection { get; set; }
     }
 }

@@ -8,10 +8,10 @@ namespace Model
     public class ModOfflineOrderEntry
     {
         [DataMember]
-        public string IgnoreFirmNumber { get; set; }
+        public int IgnoreFirmNumber { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime TransactionDate { get; set; }
 
         [DataMember]
         public string Exchcode { get; set; }
@@ -20,21 +20,21 @@ namespace Model
         public string BookType { get; set; }
 
         [DataMember]
-        public string FinancialDate { get; set; }
+        public DateTime FinancialDate { get; set; }
 
         [DataMember]
         public string Settlement { get; set; }
 
         [DataMember]
-        public string BatchNumber { get; set; }
+        public int BatchNumber { get; set; }
 
         [DataMember]
-        public string Fluctuation { get; set; }
+        public double Fluctuation { get; set; }
 
         [DataMember]
-        public string POADate { get; set; }
+        public DateTime POADate { get; set; }
 
         [DataMember]
-        public string tradedPrice { get; set; }
+        public int tradedPrice { get; set; }
     }
 }

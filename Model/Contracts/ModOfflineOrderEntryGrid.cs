@@ -14,13 +14,13 @@ namespace Model
         public string clientCode { get; set; }
 
         [DataMember]
-        public string Check { get; set; }
+        public bool Check { get; set; }
 
         [DataMember]
-        public string Market { get; set; }
+        public int Market { get; set; }
 
         [DataMember]
-        public string Quantity { get; set; }
+        public int Quantity { get; set; }
 
         [DataMember]
         public string BS { get; set; }
@@ -29,7 +29,7 @@ namespace Model
         public string OT { get; set; }
 
         [DataMember]
-        public string Price { get; set; }
+        public int Price { get; set; }
 
         [DataMember]
         public string SecurityName { get; set; }

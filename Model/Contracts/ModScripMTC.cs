@@ -17,22 +17,22 @@ namespace Model
         public string CUNITOFTRADING { get; set; }
 
         [DataMember]
-        public string EXPIRYDATE { get; set; }
+        public DateTime? EXPIRYDATE { get; set; }
 
         [DataMember]
-        public string MARK_LOT { get; set; }
+        public int MARK_LOT { get; set; }
 
         [DataMember]
-        public string NBASEUNIT { get; set; }
+        public double NBASEUNIT { get; set; }
 
         [DataMember]
-        public string NGENERALDENOMINATOR { get; set; }
+        public double NGENERALDENOMINATOR { get; set; }
 
         [DataMember]
-        public string NGENERALNUMERATOR { get; set; }
+        public double NGENERALNUMERATOR { get; set; }
 
         [DataMember]
-        public string NTRADEABLELOT { get; set; }
+        public double NTRADEABLELOT { get; set; }
 
         [DataMember]
         public string SCRIPCODE { get; set; }

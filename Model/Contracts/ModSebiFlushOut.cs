@@ -8,12 +8,12 @@ namespace Model
     public class ModSebiFlushOut
     {
         [DataMember]
-        public string nBatchnumber { get; set; }
+        public int nBatchnumber { get; set; }
 
         [DataMember]
-        public string dTransactiondate { get; set; }
+        public DateTime dTransactiondate { get; set; }
 
         [DataMember]
-        public string dVoucherDate { get; set; }
+        public DateTime dVoucherDate { get; set; }
     }
 }

@@ -20,19 +20,19 @@ namespace Model
         public string CEXCHANGE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string CFILENAME { get; set; }
 
         [DataMember]
-        public string NSETTLEMENTNO { get; set; }
+        public int NSETTLEMENTNO { get; set; }
 
         [DataMember]
         public string CNEWFILENAME { get; set; }
 
         [DataMember]
-        public string DTRANDATE { get; set; }
+        public DateTime DTRANDATE { get; set; }
 
         [DataMember]
         public string CBOOKTYPE { get; set; }
@@ -47,13 +47,13 @@ namespace Model
         public string MemberCode { get; set; }
 
         [DataMember]
-        public string NFAILEDRECORDS { get; set; }
+        public int NFAILEDRECORDS { get; set; }
 
         [DataMember]
-        public string NSUCCESSRECRODS { get; set; }
+        public int NSUCCESSRECRODS { get; set; }
 
         [DataMember]
-        public string NTOTALRECORDS { get; set; }
+        public int NTOTALRECORDS { get; set; }
 
         [DataMember]
         public string CRESPONSEMSG { get; set; }
@@ -68,7 +68,7 @@ namespace Model
         public string IgnoreBrokerage { get; set; }
 
         [DataMember]
-        public string IsFileExists { get; set; }
+        public bool IsFileExists { get; set; }
 
         [DataMember]
         public string PAYOUT_DATE_S { get; set; }

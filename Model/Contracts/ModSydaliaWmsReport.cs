@@ -14,13 +14,13 @@ namespace Model
         public string ICSCHEDULER { get; set; }
 
         [DataMember]
-        public string IDENDDATE { get; set; }
+        public DateTime IDENDDATE { get; set; }
 
         [DataMember]
-        public string IDLEDGERDATE { get; set; }
+        public DateTime IDLEDGERDATE { get; set; }
 
         [DataMember]
-        public string IDSTARTDATE { get; set; }
+        public DateTime IDSTARTDATE { get; set; }
 
         [DataMember]
         public string INACTIVECLIENTS { get; set; }
@@ -29,10 +29,10 @@ namespace Model
         public string INBANKWMSFLAG { get; set; }
 
         [DataMember]
-        public string INENTIREDATE { get; set; }
+        public int INENTIREDATE { get; set; }
 
         [DataMember]
-        public string INMODIFIEDDATE { get; set; }
+        public int INMODIFIEDDATE { get; set; }
 
         [DataMember]
         public string INWMSFLAG { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class ModTurnoverSC
     {
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public int tnAngleselection { get; set; }
 
         [DataMember]
         public string tcClientFilter { get; set; }
@@ -17,22 +17,22 @@ namespace Model
         public string tcExchangecode { get; set; }
 
         [DataMember]
-        public string tdEnddate { get; set; }
+        public DateTime tdEnddate { get; set; }
 
         [DataMember]
-        public string tdStartdate { get; set; }
+        public DateTime tdStartdate { get; set; }
 
         [DataMember]
         public string tcBooktypecode { get; set; }
 
         [DataMember]
-        public string tnEntirebooktype { get; set; }
+        public int tnEntirebooktype { get; set; }
 
         [DataMember]
-        public string tnEntireexchange { get; set; }
+        public int tnEntireexchange { get; set; }
 
         [DataMember]
-        public string tnPageSkip { get; set; }
+        public int tnPageSkip { get; set; }
 
         [DataMember]
         public string tcFirmFilter { get; set; }
@@ -50,16 +50,16 @@ namespace Model
         public string tcStartclientname { get; set; }
 
         [DataMember]
-        public string tnIncludefobalance { get; set; }
+        public int tnIncludefobalance { get; set; }
 
         [DataMember]
-        public string tnIgnorefirmnumber { get; set; }
+        public int tnIgnorefirmnumber { get; set; }
 
         [DataMember]
-        public string tnTransfermodeclearance { get; set; }
+        public int tnTransfermodeclearance { get; set; }
 
         [DataMember]
-        public string tnTurnonStrike { get; set; }
+        public int tnTurnonStrike { get; set; }
 
         [DataMember]
         public string tcClientCode { get; set; }
@@ -74,37 +74,37 @@ namespace Model
         public string tcProducttype { get; set; }
 
         [DataMember]
-        public string tdFoPayindate { get; set; }
+        public DateTime tdFoPayindate { get; set; }
 
         [DataMember]
-        public string tdFopayoutdate { get; set; }
+        public DateTime tdFopayoutdate { get; set; }
 
         [DataMember]
-        public string tdFundedstockdate { get; set; }
+        public DateTime tdFundedstockdate { get; set; }
 
         [DataMember]
-        public string tdSqoffdate { get; set; }
+        public DateTime tdSqoffdate { get; set; }
 
         [DataMember]
-        public string tnClearbalance { get; set; }
+        public int tnClearbalance { get; set; }
 
         [DataMember]
-        public string tnIgnoreelm { get; set; }
+        public int tnIgnoreelm { get; set; }
 
         [DataMember]
-        public string tnIncludemarginaccount { get; set; }
+        public int tnIncludemarginaccount { get; set; }
 
         [DataMember]
-        public string tnManualvalfactor { get; set; }
+        public double tnManualvalfactor { get; set; }
 
         [DataMember]
-        public string tnProductcode { get; set; }
+        public int tnProductcode { get; set; }
 
         [DataMember]
-        public string tnRiskpercentage { get; set; }
+        public double tnRiskpercentage { get; set; }
 
         [DataMember]
-        public string tnUseAgreementnumber { get; set; }
+        public int tnUseAgreementnumber { get; set; }
 
         [DataMember]
         public string OptionTyp { get; set; }
@@ -116,28 +116,28 @@ namespace Model
         public string tcBranchfilter { get; set; }
 
         [DataMember]
-        public string tnEconfirmflag { get; set; }
+        public int tnEconfirmflag { get; set; }
 
         [DataMember]
-        public string tnEndSettlement { get; set; }
+        public int tnEndSettlement { get; set; }
 
         [DataMember]
-        public string tnEntirebranch { get; set; }
+        public int tnEntirebranch { get; set; }
 
         [DataMember]
-        public string tnEntireproduct { get; set; }
+        public int tnEntireproduct { get; set; }
 
         [DataMember]
-        public string tnFundedstockatcost { get; set; }
+        public int tnFundedstockatcost { get; set; }
 
         [DataMember]
-        public string tnPrintonlyFailures { get; set; }
+        public int tnPrintonlyFailures { get; set; }
 
         [DataMember]
-        public string tnPrintonlybounced { get; set; }
+        public int tnPrintonlybounced { get; set; }
 
         [DataMember]
-        public string tnStartsettlement { get; set; }
+        public int tnStartsettlement { get; set; }
 
         [DataMember]
         public string tcClientfilter { get; set; }
@@ -161,27 +161,27 @@ namespace Model
         public string tdTransactiondate { get; set; }
 
         [DataMember]
-        public string tnAdjustrefund { get; set; }
+        public int tnAdjustrefund { get; set; }
 
         [DataMember]
         public string tnClientAngleselection { get; set; }
 
         [DataMember]
-        public string tnDatasessionid { get; set; }
+        public int tnDatasessionid { get; set; }
 
         [DataMember]
-        public string tnEntireZone { get; set; }
+        public int tnEntireZone { get; set; }
 
         [DataMember]
-        public string tnEntireregion { get; set; }
+        public int tnEntireregion { get; set; }
 
         [DataMember]
-        public string tnIgnoreexchange { get; set; }
+        public int tnIgnoreexchange { get; set; }
 
         [DataMember]
-        public string tnSebiturnover { get; set; }
+        public int tnSebiturnover { get; set; }
 
         [DataMember]
-        public string tnTradePending { get; set; }
+        public int tnTradePending { get; set; }
     }
 }

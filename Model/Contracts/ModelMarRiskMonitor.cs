@@ -149,7 +149,7 @@ namespace Model
         public string MinDate { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string NetMarginStockLimit { get; set; }
@@ -269,6 +269,6 @@ namespace Model
         public string TermCode { get; set; }
 
         [DataMember]
-        public string nUserdefinednetmargin { get; set; }
+        public double nUserdefinednetmargin { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class ModelMarRiskMonitorExport
     {
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string cClientcode { get; set; }
@@ -29,6 +29,6 @@ namespace Model
         public string nNetmargin { get; set; }
 
         [DataMember]
-        public string nUserdefinedNetmargin { get; set; }
+        public double nUserdefinedNetmargin { get; set; }
     }
 }

@@ -20,31 +20,31 @@ namespace Model
         public string JobName { get; set; }
 
         [DataMember]
-        public string jobFor { get; set; }
+        public int jobFor { get; set; }
 
         [DataMember]
-        public string IsRunJob { get; set; }
+        public int IsRunJob { get; set; }
 
         [DataMember]
         public string JobParamFileName { get; set; }
 
         [DataMember]
-        public string isFTPNeeded { get; set; }
+        public bool isFTPNeeded { get; set; }
 
         [DataMember]
         public string jobtype { get; set; }
 
         [DataMember]
-        public string JobInterval { get; set; }
+        public int JobInterval { get; set; }
 
         [DataMember]
         public string JobStartDate { get; set; }
 
         [DataMember]
-        public string JobStartTime { get; set; }
+        public DateTime JobStartTime { get; set; }
 
         [DataMember]
-        public string jobParam { get; set; }
+        public byte[] jobParam { get; set; }
 
         [DataMember]
         public string mcJobEndDateTime { get; set; }

@@ -7,10 +7,15 @@ namespace Model
     [DataContract]
     public enum MyChartType
     {
-        [EnumMember] Pie,
-        [EnumMember] Bar,
-        [EnumMember] BarChart,
-        [EnumMember] MultiBarChart,
-        [EnumMember] TrendGraph
+        [EnumMember]
+        Pie,
+        [EnumMember]
+        Bar,
+        [EnumMember]
+        BarChart,
+        [EnumMember]
+        MultiBarChart,
+        [EnumMember]
+        TrendGraph
     }
 }

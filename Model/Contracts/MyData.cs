@@ -8,15 +8,15 @@ namespace Model
     public class MyData
     {
         [DataMember]
-        public string VALUEMEMBER { get; set; }
+        public int VALUEMEMBER { get; set; }
 
         [DataMember]
-        public string ENABLE { get; set; }
+        public bool ENABLE { get; set; }
 
         [DataMember]
         public string DISPLAYMEMBER { get; set; }
 
         [DataMember]
-        public string ISFOREGROUND { get; set; }
+        public object ISFOREGROUND { get; set; }
     }
 }

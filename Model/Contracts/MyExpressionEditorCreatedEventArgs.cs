@@ -8,12 +8,12 @@ namespace Model
     public class MyExpressionEditorCreatedEventArgs
     {
         [DataMember]
-        public string ExpressionEditorControl { get; set; }
+        public object ExpressionEditorControl { get; set; }
 
         [DataMember]
         public string ExpressionEditorMode { get; set; }
 
         [DataMember]
-        public string Handled { get; set; }
+        public bool Handled { get; set; }
     }
 }

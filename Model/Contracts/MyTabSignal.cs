@@ -8,7 +8,7 @@ namespace Model
     public class MyTabSignal
     {
         [DataMember]
-        public string MyPageStatus { get; set; }
+        public PageStatus MyPageStatus { get; set; }
 
         [DataMember]
         public string MyTitle { get; set; }

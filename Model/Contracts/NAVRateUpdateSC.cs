@@ -29,12 +29,12 @@ namespace Model
         public string CSYMBOL { get; set; }
 
         [DataMember]
-        public string DNAVDATE { get; set; }
+        public DateTime DNAVDATE { get; set; }
 
         [DataMember]
         public string NFINANCIALYEAR { get; set; }
 
         [DataMember]
-        public string NNAVVALUE { get; set; }
+        public double NNAVVALUE { get; set; }
     }
 }

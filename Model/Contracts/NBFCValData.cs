@@ -8,9 +8,9 @@ namespace Model
     public class NBFCValData
     {
         [DataMember]
-        public string isSelected { get; set; }
+        public bool isSelected { get; set; }
 
         [DataMember]
-        public string inValFactor { get; set; }
+        public int inValFactor { get; set; }
     }
 }

@@ -14,13 +14,13 @@ namespace Model
         public string CCLIENTBOID { get; set; }
 
         [DataMember]
-        public string NCREDITAMOUNT { get; set; }
+        public decimal NCREDITAMOUNT { get; set; }
 
         [DataMember]
-        public string NDEBITAMOUNT { get; set; }
+        public decimal NDEBITAMOUNT { get; set; }
 
         [DataMember]
-        public string BILLDATE { get; set; }
+        public DateTime BILLDATE { get; set; }
 
         [DataMember]
         public string CVOUCHERNUMBER { get; set; }
@@ -35,10 +35,10 @@ namespace Model
         public string DSTARTTRANSACTIONDATE { get; set; }
 
         [DataMember]
-        public string NJOURNALCREDIT { get; set; }
+        public decimal NJOURNALCREDIT { get; set; }
 
         [DataMember]
-        public string NJOURNALDEBIT { get; set; }
+        public decimal NJOURNALDEBIT { get; set; }
 
         [DataMember]
         public string CJOURNALVOUCHER { get; set; }
@@ -47,15 +47,15 @@ namespace Model
         public string DJOURNALDATE { get; set; }
 
         [DataMember]
-        public string NCHARGES { get; set; }
+        public decimal NCHARGES { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public decimal NQUANTITY { get; set; }
 
         [DataMember]
-        public string NSDLCHARGE { get; set; }
+        public decimal NSDLCHARGE { get; set; }
 
         [DataMember]
-        public string NVALUE { get; set; }
+        public decimal NVALUE { get; set; }
     }
 }

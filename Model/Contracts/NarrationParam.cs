@@ -44,9 +44,9 @@ namespace Model
         public string icreasonshortname { get; set; }
 
         [DataMember]
-        public string inchargeamount { get; set; }
+        public double inchargeamount { get; set; }
 
         [DataMember]
-        public string indefaultermarking { get; set; }
+        public short indefaultermarking { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class NetIncomeSC
     {
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string cFirmNum { get; set; }
@@ -20,9 +20,9 @@ namespace Model
         public string CTOTALINCOME { get; set; }
 
         [DataMember]
-        public string NTOTEXPENCES { get; set; }
+        public double NTOTEXPENCES { get; set; }
 
         [DataMember]
-        public string NTOTINCOME { get; set; }
+        public double NTOTINCOME { get; set; }
     }
 }

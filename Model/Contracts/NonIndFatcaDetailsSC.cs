@@ -14,7 +14,7 @@ namespace Model
         public string cNonIndFIICategory { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string cCoutryofRegistration { get; set; }

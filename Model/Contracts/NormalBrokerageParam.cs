@@ -35,24 +35,24 @@ namespace Model
         public string icuseraction { get; set; }
 
         [DataMember]
-        public string inTotalContractbrok { get; set; }
+        public double inTotalContractbrok { get; set; }
 
         [DataMember]
-        public string incontractbrok { get; set; }
+        public double incontractbrok { get; set; }
 
         [DataMember]
-        public string infarcontractbrok { get; set; }
+        public double infarcontractbrok { get; set; }
 
         [DataMember]
-        public string infomaxbrok { get; set; }
+        public double infomaxbrok { get; set; }
 
         [DataMember]
-        public string inmaxorderbrok { get; set; }
+        public double inmaxorderbrok { get; set; }
 
         [DataMember]
-        public string inminimumorderpercentage { get; set; }
+        public double inminimumorderpercentage { get; set; }
 
         [DataMember]
-        public string inmintotalbrok { get; set; }
+        public double inmintotalbrok { get; set; }
     }
 }

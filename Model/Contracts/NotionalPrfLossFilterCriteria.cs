@@ -17,16 +17,16 @@ namespace Model
         public string FoString { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime TransactionDate { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }
 
         [DataMember]
-        public string ClientListAngleSelection { get; set; }
+        public int ClientListAngleSelection { get; set; }
 
         [DataMember]
-        public string FormType { get; set; }
+        public FormTypeName FormType { get; set; }
 
         [DataMember]
         public string SortingBy { get; set; }
@@ -35,7 +35,7 @@ namespace Model
         public string tcClientfilter { get; set; }
 
         [DataMember]
-        public string tlIncludebf { get; set; }
+        public bool tlIncludebf { get; set; }
 
         [DataMember]
         public string BillFilterString { get; set; }
@@ -53,7 +53,7 @@ namespace Model
         public string DrCashString { get; set; }
 
         [DataMember]
-        public string EntireAccounts { get; set; }
+        public int EntireAccounts { get; set; }
 
         [DataMember]
         public string FoCString { get; set; }
@@ -74,31 +74,31 @@ namespace Model
         public string ExchangeBookType { get; set; }
 
         [DataMember]
-        public string PageSkipPerClient { get; set; }
+        public int PageSkipPerClient { get; set; }
 
         [DataMember]
-        public string tnProductcode { get; set; }
+        public int tnProductcode { get; set; }
 
         [DataMember]
-        public string EndDate { get; set; }
+        public DateTime EndDate { get; set; }
 
         [DataMember]
         public string OperatorCriteria { get; set; }
 
         [DataMember]
-        public string ClientSelection { get; set; }
+        public int ClientSelection { get; set; }
 
         [DataMember]
         public string ReportType { get; set; }
 
         [DataMember]
-        public string StockExchange { get; set; }
+        public bool StockExchange { get; set; }
 
         [DataMember]
-        public string tlOptionsatprevclose { get; set; }
+        public bool tlOptionsatprevclose { get; set; }
 
         [DataMember]
-        public string StartDate { get; set; }
+        public DateTime StartDate { get; set; }
 
         [DataMember]
         public string tcReportPDF { get; set; }
@@ -113,7 +113,7 @@ namespace Model
         public string EndCode { get; set; }
 
         [DataMember]
-        public string NoOfCopies { get; set; }
+        public int NoOfCopies { get; set; }
 
         [DataMember]
         public string OptionType { get; set; }
@@ -125,10 +125,10 @@ namespace Model
         public string StockExchangeCode { get; set; }
 
         [DataMember]
-        public string tlOnMarketRate { get; set; }
+        public bool tlOnMarketRate { get; set; }
 
         [DataMember]
-        public string FinEndDate { get; set; }
+        public DateTime FinEndDate { get; set; }
 
         [DataMember]
         public string preFinancialyear { get; set; }
@@ -146,7 +146,7 @@ namespace Model
         public string Physicalstring { get; set; }
 
         [DataMember]
-        public string Pickltp { get; set; }
+        public bool Pickltp { get; set; }
 
         [DataMember]
         public string reportfostring { get; set; }

@@ -11,6 +11,6 @@ namespace Model
         public string OperatorCriteria { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime TransactionDate { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class NotionalProfitLossDerEntity
     {
         [DataMember]
-        public string DelQty { get; set; }
+        public int? DelQty { get; set; }
 
         [DataMember]
         public string ClientCode { get; set; }
@@ -26,13 +26,13 @@ namespace Model
         public string ScripCode { get; set; }
 
         [DataMember]
-        public string Delivery { get; set; }
+        public double Delivery { get; set; }
 
         [DataMember]
         public string ClCode { get; set; }
 
         [DataMember]
-        public string NetQty { get; set; }
+        public double NetQty { get; set; }
 
         [DataMember]
         public string SMSMessage { get; set; }
@@ -47,10 +47,10 @@ namespace Model
         public string Mobile { get; set; }
 
         [DataMember]
-        public string Settlement { get; set; }
+        public int Settlement { get; set; }
 
         [DataMember]
-        public string GridExpand { get; set; }
+        public bool GridExpand { get; set; }
 
         [DataMember]
         public string DEMAT { get; set; }
@@ -65,7 +65,7 @@ namespace Model
         public string StockExchangeCode { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime? TransactionDate { get; set; }
 
         [DataMember]
         public string BrCode { get; set; }

@@ -8,31 +8,31 @@ namespace Model
     public class OdinMarginUpload
     {
         [DataMember]
-        public string ignoreMaxFlag { get; set; }
+        public int ignoreMaxFlag { get; set; }
 
         [DataMember]
-        public string isDataShowInGrid { get; set; }
+        public bool isDataShowInGrid { get; set; }
 
         [DataMember]
-        public string toPeriodicity { get; set; }
+        public List<MarginParameterLimits> toPeriodicity { get; set; }
 
         [DataMember]
-        public string CreditInterest { get; set; }
+        public int CreditInterest { get; set; }
 
         [DataMember]
-        public string Delaypaycharges { get; set; }
+        public int Delaypaycharges { get; set; }
 
         [DataMember]
-        public string ExcludefO { get; set; }
+        public int ExcludefO { get; set; }
 
         [DataMember]
-        public string IncludeMargin { get; set; }
+        public int IncludeMargin { get; set; }
 
         [DataMember]
-        public string SetOffBalance { get; set; }
+        public int SetOffBalance { get; set; }
 
         [DataMember]
-        public string entireFirm { get; set; }
+        public int entireFirm { get; set; }
 
         [DataMember]
         public string exchangeFilter { get; set; }
@@ -41,106 +41,106 @@ namespace Model
         public string firmFilter { get; set; }
 
         [DataMember]
-        public string onlyFinanceFlag { get; set; }
+        public int onlyFinanceFlag { get; set; }
 
         [DataMember]
-        public string restrictNegativeMarginFlag { get; set; }
+        public int restrictNegativeMarginFlag { get; set; }
 
         [DataMember]
-        public string tnAgeingPerLed { get; set; }
+        public int tnAgeingPerLed { get; set; }
 
         [DataMember]
-        public string tnAgeingbuyblock { get; set; }
+        public int tnAgeingbuyblock { get; set; }
 
         [DataMember]
-        public string tnIgnorebounced { get; set; }
+        public int tnIgnorebounced { get; set; }
 
         [DataMember]
-        public string BalancemarginFlag { get; set; }
+        public int BalancemarginFlag { get; set; }
 
         [DataMember]
-        public string ClicategorizedFlag { get; set; }
+        public int ClicategorizedFlag { get; set; }
 
         [DataMember]
-        public string DpchargesFlag { get; set; }
+        public int DpchargesFlag { get; set; }
 
         [DataMember]
-        public string ProductgroupFlag { get; set; }
+        public int ProductgroupFlag { get; set; }
 
         [DataMember]
-        public string clearFinBalanceFlag { get; set; }
+        public int clearFinBalanceFlag { get; set; }
 
         [DataMember]
-        public string clearStocksFlag { get; set; }
+        public int clearStocksFlag { get; set; }
 
         [DataMember]
-        public string clientSegmentActivateFlag { get; set; }
+        public int clientSegmentActivateFlag { get; set; }
 
         [DataMember]
-        public string combineLimitFlag { get; set; }
+        public int combineLimitFlag { get; set; }
 
         [DataMember]
-        public string dailyLimitFlag { get; set; }
+        public int dailyLimitFlag { get; set; }
 
         [DataMember]
-        public string dealerFrontEndcodeFlag { get; set; }
+        public int dealerFrontEndcodeFlag { get; set; }
 
         [DataMember]
-        public string directDepositFlag { get; set; }
+        public int directDepositFlag { get; set; }
 
         [DataMember]
-        public string entireExchange { get; set; }
+        public int entireExchange { get; set; }
 
         [DataMember]
-        public string excludePOA { get; set; }
+        public int excludePOA { get; set; }
 
         [DataMember]
-        public string financeBGFlag { get; set; }
+        public int financeBGFlag { get; set; }
 
         [DataMember]
-        public string financeCollatFlag { get; set; }
+        public int financeCollatFlag { get; set; }
 
         [DataMember]
-        public string ignoreHairCut { get; set; }
+        public int ignoreHairCut { get; set; }
 
         [DataMember]
-        public string ignoreInactiveClientFlag { get; set; }
+        public int ignoreInactiveClientFlag { get; set; }
 
         [DataMember]
-        public string ignoreInstitutionFlag { get; set; }
+        public int ignoreInstitutionFlag { get; set; }
 
         [DataMember]
-        public string ignoreMasterSettingsFlag { get; set; }
+        public int ignoreMasterSettingsFlag { get; set; }
 
         [DataMember]
-        public string ignoreSpanFlag { get; set; }
+        public int ignoreSpanFlag { get; set; }
 
         [DataMember]
-        public string incrementalFileFlag { get; set; }
+        public int incrementalFileFlag { get; set; }
 
         [DataMember]
-        public string ipAddressFileFlag { get; set; }
+        public int ipAddressFileFlag { get; set; }
 
         [DataMember]
-        public string lasClientFlag { get; set; }
+        public int lasClientFlag { get; set; }
 
         [DataMember]
-        public string loginfirmsetting { get; set; }
+        public int loginfirmsetting { get; set; }
 
         [DataMember]
-        public string regionWiseFileCreationFlag { get; set; }
+        public int regionWiseFileCreationFlag { get; set; }
 
         [DataMember]
-        public string restrictNegativeExposerFlag { get; set; }
+        public int restrictNegativeExposerFlag { get; set; }
 
         [DataMember]
-        public string restrictpanExporsureFlag { get; set; }
+        public int restrictpanExporsureFlag { get; set; }
 
         [DataMember]
-        public string seperateInternetFileFlag { get; set; }
+        public int seperateInternetFileFlag { get; set; }
 
         [DataMember]
-        public string stock2timeLedgerFlag { get; set; }
+        public int stock2timeLedgerFlag { get; set; }
 
         [DataMember]
         public string tcComFirmnumber { get; set; }
@@ -161,103 +161,103 @@ namespace Model
         public string tdMarketdate { get; set; }
 
         [DataMember]
-        public string tnAddcusastockstodepositaspervar { get; set; }
+        public int tnAddcusastockstodepositaspervar { get; set; }
 
         [DataMember]
-        public string tnAdhocdepositfile { get; set; }
+        public int tnAdhocdepositfile { get; set; }
 
         [DataMember]
-        public string tnAgeingRunningbalance { get; set; }
+        public int tnAgeingRunningbalance { get; set; }
 
         [DataMember]
-        public string tnBentopoolcharge { get; set; }
+        public double tnBentopoolcharge { get; set; }
 
         [DataMember]
-        public string tnBothside { get; set; }
+        public int tnBothside { get; set; }
 
         [DataMember]
-        public string tnBranchsegregation { get; set; }
+        public int tnBranchsegregation { get; set; }
 
         [DataMember]
-        public string tnDeducttodayqty { get; set; }
+        public int tnDeducttodayqty { get; set; }
 
         [DataMember]
-        public string tnDepositaspervar { get; set; }
+        public int tnDepositaspervar { get; set; }
 
         [DataMember]
-        public string tnExcludeBranchlimitmaster { get; set; }
+        public int tnExcludeBranchlimitmaster { get; set; }
 
         [DataMember]
-        public string tnExcludeSuspendedscrip { get; set; }
+        public int tnExcludeSuspendedscrip { get; set; }
 
         [DataMember]
-        public string tnExcludepledgefromvar { get; set; }
+        public int tnExcludepledgefromvar { get; set; }
 
         [DataMember]
-        public string tnFuturereceipt { get; set; }
+        public int tnFuturereceipt { get; set; }
 
         [DataMember]
-        public string tnIgnoreFundedstocks { get; set; }
+        public int tnIgnoreFundedstocks { get; set; }
 
         [DataMember]
-        public string tnIgnorePOAValuation { get; set; }
+        public int tnIgnorePOAValuation { get; set; }
 
         [DataMember]
-        public string tnIgnorePoabenefitflag { get; set; }
+        public int tnIgnorePoabenefitflag { get; set; }
 
         [DataMember]
-        public string tnIgnorecusaaccount { get; set; }
+        public int tnIgnorecusaaccount { get; set; }
 
         [DataMember]
-        public string tnIgnoreprovider { get; set; }
+        public int tnIgnoreprovider { get; set; }
 
         [DataMember]
-        public string tnIncludepoainbranch { get; set; }
+        public int tnIncludepoainbranch { get; set; }
 
         [DataMember]
-        public string tnInpercentage { get; set; }
+        public int tnInpercentage { get; set; }
 
         [DataMember]
-        public string tnIntercharge { get; set; }
+        public double tnIntercharge { get; set; }
 
         [DataMember]
-        public string tnLimitsegregate { get; set; }
+        public int tnLimitsegregate { get; set; }
 
         [DataMember]
-        public string tnMultiperiodicitydiffmargin { get; set; }
+        public int tnMultiperiodicitydiffmargin { get; set; }
 
         [DataMember]
-        public string tnOffmarket { get; set; }
+        public double tnOffmarket { get; set; }
 
         [DataMember]
-        public string tnPerscriponlyonce { get; set; }
+        public int tnPerscriponlyonce { get; set; }
 
         [DataMember]
-        public string tnSpanchargecode { get; set; }
+        public int tnSpanchargecode { get; set; }
 
         [DataMember]
-        public string tnTransfermodeclearance { get; set; }
+        public int tnTransfermodeclearance { get; set; }
 
         [DataMember]
-        public string tnUsetemplate { get; set; }
+        public int tnUsetemplate { get; set; }
 
         [DataMember]
         public string versionControl { get; set; }
 
         [DataMember]
-        public string cashPayinDate { get; set; }
+        public DateTime cashPayinDate { get; set; }
 
         [DataMember]
         public string financialDate { get; set; }
 
         [DataMember]
-        public string grossCheck { get; set; }
+        public int grossCheck { get; set; }
 
         [DataMember]
-        public string grossExposerMultiplier { get; set; }
+        public double grossExposerMultiplier { get; set; }
 
         [DataMember]
-        public string ignoreMaxFlag1 { get; set; }
+        public bool ignoreMaxFlag1 { get; set; }
 
         [DataMember]
         public string intEndDate { get; set; }
@@ -272,13 +272,13 @@ namespace Model
         public string tdCommoditydate { get; set; }
 
         [DataMember]
-        public string tdPoadate { get; set; }
+        public DateTime tdPoadate { get; set; }
 
         [DataMember]
-        public string tdSpandate { get; set; }
+        public DateTime tdSpandate { get; set; }
 
         [DataMember]
-        public string tnAboveage { get; set; }
+        public int tnAboveage { get; set; }
 
         [DataMember]
         public string transactionDate { get; set; }

@@ -47,13 +47,13 @@ namespace Model
         public string IDTRANSACTIONDATE { get; set; }
 
         [DataMember]
-        public string INIGNOREBILLTOBILL { get; set; }
+        public int INIGNOREBILLTOBILL { get; set; }
 
         [DataMember]
-        public string ININCLUDEMARGIN { get; set; }
+        public int ININCLUDEMARGIN { get; set; }
 
         [DataMember]
-        public string INONESIDECREDIT { get; set; }
+        public int INONESIDECREDIT { get; set; }
 
         [DataMember]
         public string INPRODUCTCODE { get; set; }
@@ -62,7 +62,7 @@ namespace Model
         public string INPRODUCTCODE2 { get; set; }
 
         [DataMember]
-        public string INPRODUCTSELECTION { get; set; }
+        public int INPRODUCTSELECTION { get; set; }
 
         [DataMember]
         public string OPTIONTYP { get; set; }
@@ -77,10 +77,10 @@ namespace Model
         public string icfirmnumber { get; set; }
 
         [DataMember]
-        public string inignoreexchange { get; set; }
+        public int inignoreexchange { get; set; }
 
         [DataMember]
-        public string inignoreinactiveclient { get; set; }
+        public int inignoreinactiveclient { get; set; }
 
         [DataMember]
         public string tdEnddate { get; set; }

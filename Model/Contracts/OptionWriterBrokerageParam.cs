@@ -29,6 +29,6 @@ namespace Model
         public string icuseraction { get; set; }
 
         [DataMember]
-        public string incontractbrok { get; set; }
+        public double incontractbrok { get; set; }
     }
 }

@@ -8,13 +8,13 @@ namespace Model
     public class OrderTradeDet
     {
         [DataMember]
-        public string Marketrate { get; set; }
+        public double Marketrate { get; set; }
 
         [DataMember]
-        public string Quantity { get; set; }
+        public decimal Quantity { get; set; }
 
         [DataMember]
-        public string Netrate { get; set; }
+        public double Netrate { get; set; }
 
         [DataMember]
         public string Specialind { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string cClientcode { get; set; }
 
         [DataMember]
-        public string inProduct { get; set; }
+        public int inProduct { get; set; }
 
         [DataMember]
         public string InstMark { get; set; }
@@ -53,10 +53,10 @@ namespace Model
         public string inStrikeprice { get; set; }
 
         [DataMember]
-        public string Subtransaction { get; set; }
+        public int Subtransaction { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public int NSelect { get; set; }
 
         [DataMember]
         public string Ordertime { get; set; }
@@ -89,30 +89,30 @@ namespace Model
         public string Productname { get; set; }
 
         [DataMember]
-        public string inSubProduct { get; set; }
+        public int inSubProduct { get; set; }
 
         [DataMember]
-        public string Instlot { get; set; }
+        public int Instlot { get; set; }
 
         [DataMember]
-        public string STTExcashdel { get; set; }
+        public double STTExcashdel { get; set; }
 
         [DataMember]
-        public string Servicetax { get; set; }
+        public double Servicetax { get; set; }
 
         [DataMember]
-        public string nBatchnumber { get; set; }
+        public int nBatchnumber { get; set; }
 
         [DataMember]
-        public string nCGSTpercent { get; set; }
+        public double nCGSTpercent { get; set; }
 
         [DataMember]
-        public string nIGSTpercent { get; set; }
+        public double nIGSTpercent { get; set; }
 
         [DataMember]
-        public string nSGSTpercent { get; set; }
+        public double nSGSTpercent { get; set; }
 
         [DataMember]
-        public string nUGSTpercent { get; set; }
+        public double nUGSTpercent { get; set; }
     }
 }

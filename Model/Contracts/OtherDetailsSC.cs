@@ -8,16 +8,16 @@ namespace Model
     public class OtherDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
-        public string Cfiiclient { get; set; }
+        public bool Cfiiclient { get; set; }
 
         [DataMember]
-        public string Cinstitutionclient { get; set; }
+        public bool Cinstitutionclient { get; set; }
 
         [DataMember]
-        public string Cwarehousingclient { get; set; }
+        public bool Cwarehousingclient { get; set; }
 
         [DataMember]
         public string Nriclient { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string Cspanchargecode { get; set; }
 
         [DataMember]
-        public string Nlimitpendingperscrip { get; set; }
+        public int Nlimitpendingperscrip { get; set; }
 
         [DataMember]
         public string Cclientpaycategory { get; set; }
@@ -35,7 +35,7 @@ namespace Model
         public string NElectronilgoldreceipt { get; set; }
 
         [DataMember]
-        public string Cenableexchmarginrules { get; set; }
+        public bool Cenableexchmarginrules { get; set; }
 
         [DataMember]
         public string Cnbfcfinancialpickup { get; set; }
@@ -50,16 +50,16 @@ namespace Model
         public string Cmaintainportfolio { get; set; }
 
         [DataMember]
-        public string Cprintbill { get; set; }
+        public bool Cprintbill { get; set; }
 
         [DataMember]
-        public string Cprintcontract { get; set; }
+        public bool Cprintcontract { get; set; }
 
         [DataMember]
         public string NEntityIdNo { get; set; }
 
         [DataMember]
-        public string NInternetsoftware { get; set; }
+        public int NInternetsoftware { get; set; }
 
         [DataMember]
         public string Ninternettradingclient { get; set; }

@@ -11,15 +11,15 @@ namespace Model
         public string Cyear { get; set; }
 
         [DataMember]
-        public string Dtnetworth { get; set; }
+        public DateTime Dtnetworth { get; set; }
 
         [DataMember]
-        public string Namlprofile { get; set; }
+        public int Namlprofile { get; set; }
 
         [DataMember]
-        public string Nincome { get; set; }
+        public int Nincome { get; set; }
 
         [DataMember]
-        public string Nnetworth { get; set; }
+        public int Nnetworth { get; set; }
     }
 }

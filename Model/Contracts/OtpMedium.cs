@@ -7,8 +7,11 @@ namespace Model
     [DataContract]
     public enum OtpMedium
     {
-        [EnumMember] Mobile,
-        [EnumMember] Both,
-        [EnumMember] Email
+        [EnumMember]
+        Mobile,
+        [EnumMember]
+        Both,
+        [EnumMember]
+        Email
     }
 }

@@ -7,7 +7,9 @@ namespace Model
     [DataContract]
     public enum PDFExportCriteria
     {
-        [EnumMember] Single_PDF_File,
-        [EnumMember] Split_PDF_File
+        [EnumMember]
+        Single_PDF_File,
+        [EnumMember]
+        Split_PDF_File
     }
 }

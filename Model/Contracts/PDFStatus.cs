@@ -14,6 +14,6 @@ namespace Model
         public string FileName { get; set; }
 
         [DataMember]
-        public string EndDateTime { get; set; }
+        public DateTime EndDateTime { get; set; }
     }
 }

@@ -20,7 +20,7 @@ namespace Model
         public string DPID { get; set; }
 
         [DataMember]
-        public string transid { get; set; }
+        public int transid { get; set; }
 
         [DataMember]
         public string icuact { get; set; }

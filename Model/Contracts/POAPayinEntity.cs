@@ -8,28 +8,28 @@ namespace Model
     public class POAPayinEntity
     {
         [DataMember]
-        public string POADate { get; set; }
+        public DateTime POADate { get; set; }
 
         [DataMember]
         public string txtDPID { get; set; }
 
         [DataMember]
-        public string EnableIgNBFC { get; set; }
+        public bool EnableIgNBFC { get; set; }
 
         [DataMember]
-        public string ExecutionDate { get; set; }
+        public DateTime ExecutionDate { get; set; }
 
         [DataMember]
-        public string chkIgNBFC { get; set; }
+        public int chkIgNBFC { get; set; }
 
         [DataMember]
-        public string chkLASCl { get; set; }
+        public int chkLASCl { get; set; }
 
         [DataMember]
-        public string EnableFirm { get; set; }
+        public bool EnableFirm { get; set; }
 
         [DataMember]
-        public string Financedate { get; set; }
+        public DateTime Financedate { get; set; }
 
         [DataMember]
         public string txtCerSub { get; set; }
@@ -38,15 +38,15 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public string EndDate { get; set; }
+        public DateTime EndDate { get; set; }
 
         [DataMember]
-        public string StartDate { get; set; }
+        public DateTime StartDate { get; set; }
 
         [DataMember]
-        public string chkDedDay { get; set; }
+        public int chkDedDay { get; set; }
 
         [DataMember]
-        public string txtCheque { get; set; }
+        public long txtCheque { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class POAPayinGridEntity
     {
         [DataMember]
-        public string NSTKPICKUP { get; set; }
+        public double NSTKPICKUP { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }
@@ -41,7 +41,7 @@ namespace Model
         public string NFINBALANCE { get; set; }
 
         [DataMember]
-        public string NTOTALSHORTAGE { get; set; }
+        public double NTOTALSHORTAGE { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }
@@ -62,6 +62,6 @@ namespace Model
         public string NSTKAVAILABLE { get; set; }
 
         [DataMember]
-        public string NVALLAN { get; set; }
+        public int NVALLAN { get; set; }
     }
 }

@@ -8,15 +8,15 @@ namespace Model
     public class POAStockinTransit
     {
         [DataMember]
-        public string HoldDate { get; set; }
+        public DateTime HoldDate { get; set; }
 
         [DataMember]
-        public string InTransitDate { get; set; }
+        public DateTime InTransitDate { get; set; }
 
         [DataMember]
-        public string SelectedBseEXchItem { get; set; }
+        public getSettlementMaster SelectedBseEXchItem { get; set; }
 
         [DataMember]
-        public string TrnDate { get; set; }
+        public DateTime TrnDate { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class POAtoBenEntity
     {
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
         public string ExchBookType { get; set; }

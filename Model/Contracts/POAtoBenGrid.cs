@@ -8,7 +8,7 @@ namespace Model
     public class POAtoBenGrid
     {
         [DataMember]
-        public string NSTKPICKUP { get; set; }
+        public double NSTKPICKUP { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class POAtoNBFCSC
     {
         [DataMember]
-        public string NSTKPICKUP { get; set; }
+        public int NSTKPICKUP { get; set; }
 
         [DataMember]
-        public string NTOBEHOLD { get; set; }
+        public int NTOBEHOLD { get; set; }
 
         [DataMember]
         public string CCLIENTNAME { get; set; }
@@ -44,7 +44,7 @@ namespace Model
         public string NPOAQTY { get; set; }
 
         [DataMember]
-        public string OP_DATE { get; set; }
+        public DateTime OP_DATE { get; set; }
 
         [DataMember]
         public string CISINELIGIBLE { get; set; }
@@ -53,7 +53,7 @@ namespace Model
         public string CL_DATE { get; set; }
 
         [DataMember]
-        public string PAYOUT_DATE_S { get; set; }
+        public DateTime PAYOUT_DATE_S { get; set; }
     }
 }
 

@@ -8,7 +8,7 @@ namespace Model
     public class PayDetFundTransBankSel
     {
         [DataMember]
-        public string ClearingBanks { get; set; }
+        public Getsegmentmaster ClearingBanks { get; set; }
 
         [DataMember]
         public string EXCHANGECODE { get; set; }

@@ -20,7 +20,7 @@ namespace Model
         public string IFSCCode { get; set; }
 
         [DataMember]
-        public string ReceivedAmt { get; set; }
+        public double ReceivedAmt { get; set; }
 
         [DataMember]
         public string Remark { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string BankName { get; set; }
 
         [DataMember]
-        public string ClearBalance { get; set; }
+        public double ClearBalance { get; set; }
 
         [DataMember]
         public string ClientName { get; set; }

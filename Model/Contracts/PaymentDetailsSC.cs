@@ -14,16 +14,16 @@ namespace Model
         public string CSTATUS { get; set; }
 
         [DataMember]
-        public string NSTATE { get; set; }
+        public int NSTATE { get; set; }
 
         [DataMember]
         public string CEXPORTCRITERIA { get; set; }
 
         [DataMember]
-        public string NCHEQUEFROM { get; set; }
+        public int NCHEQUEFROM { get; set; }
 
         [DataMember]
-        public string NCHEQUETO { get; set; }
+        public int NCHEQUETO { get; set; }
 
         [DataMember]
         public string DENDDATE { get; set; }

@@ -14,16 +14,16 @@ namespace Model
         public string PaymentMode { get; set; }
 
         [DataMember]
-        public string ReceivedAmt { get; set; }
+        public double? ReceivedAmt { get; set; }
 
         [DataMember]
         public string Clientcode { get; set; }
 
         [DataMember]
-        public string ClearBalance { get; set; }
+        public double ClearBalance { get; set; }
 
         [DataMember]
-        public string Token { get; set; }
+        public int Token { get; set; }
 
         [DataMember]
         public string BankAccountNumber { get; set; }
@@ -59,6 +59,6 @@ namespace Model
         public string UserAction { get; set; }
 
         [DataMember]
-        public string nSource { get; set; }
+        public int nSource { get; set; }
     }
 }

@@ -8,13 +8,13 @@ namespace Model
     public class PayoutAllocdetails
     {
         [DataMember]
-        public string NBENTRANSFER { get; set; }
+        public double NBENTRANSFER { get; set; }
 
         [DataMember]
-        public string NPICKUP { get; set; }
+        public double? NPICKUP { get; set; }
 
         [DataMember]
-        public string Ugrowhandle { get; set; }
+        public int Ugrowhandle { get; set; }
 
         [DataMember]
         public string CBENDPCODE { get; set; }

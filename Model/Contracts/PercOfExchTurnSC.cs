@@ -8,9 +8,9 @@ namespace Model
     public class PercOfExchTurnSC
     {
         [DataMember]
-        public string DELPERC { get; set; }
+        public double DELPERC { get; set; }
 
         [DataMember]
-        public string TRDPERC { get; set; }
+        public double TRDPERC { get; set; }
     }
 }

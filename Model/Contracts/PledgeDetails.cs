@@ -14,9 +14,9 @@ namespace Model
         public string CDPID { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
-        public string NEXCHANGEMARGIN { get; set; }
+        public int NEXCHANGEMARGIN { get; set; }
     }
 }

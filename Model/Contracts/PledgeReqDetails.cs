@@ -8,16 +8,16 @@ namespace Model
     public class PledgeReqDetails
     {
         [DataMember]
-        public string NQUANTITYPASSED { get; set; }
+        public double NQUANTITYPASSED { get; set; }
 
         [DataMember]
-        public string NBALANCEQTY { get; set; }
+        public double NBALANCEQTY { get; set; }
 
         [DataMember]
-        public string Indexvalue { get; set; }
+        public int Indexvalue { get; set; }
 
         [DataMember]
-        public string NDOCKETNUMBER { get; set; }
+        public int NDOCKETNUMBER { get; set; }
 
         [DataMember]
         public string ROWSTATE { get; set; }
@@ -29,12 +29,12 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string NCARRYFRWDQTY { get; set; }
+        public double NCARRYFRWDQTY { get; set; }
 
         [DataMember]
         public string NPERMISSIBLEQTY { get; set; }
 
         [DataMember]
-        public string NTOTALQUANTITY { get; set; }
+        public double NTOTALQUANTITY { get; set; }
     }
 }

@@ -14,6 +14,6 @@ namespace Model
         public string CPLEDGEECODE { get; set; }
 
         [DataMember]
-        public string nExchange { get; set; }
+        public int nExchange { get; set; }
     }
 }

@@ -17,9 +17,9 @@ namespace Model
         public string CPLEDGEENAME { get; set; }
 
         [DataMember]
-        public string NEXCHANGEMARGIN { get; set; }
+        public int NEXCHANGEMARGIN { get; set; }
 
         [DataMember]
-        public string NFUNDEDSTOCK { get; set; }
+        public int NFUNDEDSTOCK { get; set; }
     }
 }

@@ -8,13 +8,13 @@ namespace Model
     public class PoaMarginPledgeRequestSC
     {
         [DataMember]
-        public string NENTEREDQUANTITY { get; set; }
+        public int NENTEREDQUANTITY { get; set; }
 
         [DataMember]
-        public string NNEWENTEREDVALUE { get; set; }
+        public double NNEWENTEREDVALUE { get; set; }
 
         [DataMember]
-        public string NALLOWABLE { get; set; }
+        public double NALLOWABLE { get; set; }
 
         [DataMember]
         public string NMARKETRATE { get; set; }

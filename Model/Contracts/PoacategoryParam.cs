@@ -11,7 +11,7 @@ namespace Model
         public string CENDCLIENTCODE { get; set; }
 
         [DataMember]
-        public string CMOBILEIMAGE { get; set; }
+        public byte[] CMOBILEIMAGE { get; set; }
 
         [DataMember]
         public string CREPORTTYPE { get; set; }
@@ -23,7 +23,7 @@ namespace Model
         public string OptionTyp { get; set; }
 
         [DataMember]
-        public string PREPORTIMAGE { get; set; }
+        public byte[] PREPORTIMAGE { get; set; }
 
         [DataMember]
         public string iccategorycode { get; set; }

@@ -20,22 +20,22 @@ namespace Model
         public string cZonefilter { get; set; }
 
         [DataMember]
-        public string nEntirebranch { get; set; }
+        public int nEntirebranch { get; set; }
 
         [DataMember]
-        public string nEntireexchange { get; set; }
+        public int nEntireexchange { get; set; }
 
         [DataMember]
-        public string nEntireregion { get; set; }
+        public int nEntireregion { get; set; }
 
         [DataMember]
-        public string nEntirezone { get; set; }
+        public int nEntirezone { get; set; }
 
         [DataMember]
-        public string Enddate { get; set; }
+        public DateTime Enddate { get; set; }
 
         [DataMember]
-        public string Startdate { get; set; }
+        public DateTime Startdate { get; set; }
 
         [DataMember]
         public string cBranchfilter { get; set; }
@@ -50,13 +50,13 @@ namespace Model
         public string cTransactiontype { get; set; }
 
         [DataMember]
-        public string nIncludedirectpayout { get; set; }
+        public short nIncludedirectpayout { get; set; }
 
         [DataMember]
         public string FileName { get; set; }
 
         [DataMember]
-        public string NoofCopies { get; set; }
+        public int NoofCopies { get; set; }
 
         [DataMember]
         public string OutputType { get; set; }

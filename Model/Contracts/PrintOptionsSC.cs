@@ -5,10 +5,10 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class PrintOptionsSC
+    public class PrintOptionsSC : IDisposable
     {
         [DataMember]
-        public string OutputIndex { get; set; }
+        public int OutputIndex { get; set; }
 
         [DataMember]
         public string PrintOption { get; set; }
@@ -29,24 +29,29 @@ namespace Model
         public string UdsSelTxt { get; set; }
 
         [DataMember]
-        public string IsReportOrderAlpha { get; set; }
+        public bool IsReportOrderAlpha { get; set; }
 
         [DataMember]
-        public string IsClientEntire { get; set; }
+        public bool IsClientEntire { get; set; }
 
         [DataMember]
-        public string IsCompanyEntire { get; set; }
+        public bool IsCompanyEntire { get; set; }
 
         [DataMember]
-        public string IsAlphabeticalSelected { get; set; }
+        public bool IsAlphabeticalSelected { get; set; }
 
         [DataMember]
-        public string IsRangeSelected { get; set; }
+        public bool IsRangeSelected { get; set; }
 
         [DataMember]
         public string CompNameFrom { get; set; }
 
         [DataMember]
         public string CompNameTo { get; set; }
+
+        /// <summary>Holds no resources; the callers dispose it when they are done with it.</summary>
+        public void Dispose()
+        {
+        }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class Printingchrgjv
     {
         [DataMember]
-        public string _NSEL { get; set; }
+        public bool _NSEL { get; set; }
 
         [DataMember]
         public string DPRINTDATE { get; set; }

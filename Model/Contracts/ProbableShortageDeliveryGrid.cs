@@ -11,7 +11,7 @@ namespace Model
         public string CMOBILE { get; set; }
 
         [DataMember]
-        public string GridExpand { get; set; }
+        public bool GridExpand { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }

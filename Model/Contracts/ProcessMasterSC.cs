@@ -8,27 +8,27 @@ namespace Model
     public class ProcessMasterSC
     {
         [DataMember]
-        public string lnadddebitper { get; set; }
+        public double lnadddebitper { get; set; }
 
         [DataMember]
-        public string lnaddinterper { get; set; }
+        public double lnaddinterper { get; set; }
 
         [DataMember]
-        public string lnaddspanper { get; set; }
+        public double lnaddspanper { get; set; }
 
         [DataMember]
-        public string lnaddstockper { get; set; }
+        public double lnaddstockper { get; set; }
 
         [DataMember]
-        public string lnminleg { get; set; }
+        public double lnminleg { get; set; }
 
         [DataMember]
-        public string lnnetmarbhaircut { get; set; }
+        public double lnnetmarbhaircut { get; set; }
 
         [DataMember]
-        public string lnnetmargin { get; set; }
+        public double lnnetmargin { get; set; }
 
         [DataMember]
-        public string lnossaleper { get; set; }
+        public double lnossaleper { get; set; }
     }
 }

@@ -8,6 +8,6 @@ namespace Model
     public class Productdesc
     {
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
     }
 }

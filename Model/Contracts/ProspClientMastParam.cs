@@ -47,6 +47,6 @@ namespace Model
         public string ictelephone1 { get; set; }
 
         [DataMember]
-        public string inprospclientpincode { get; set; }
+        public long inprospclientpincode { get; set; }
     }
 }

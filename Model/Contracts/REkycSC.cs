@@ -20,6 +20,6 @@ namespace Model
         public string FIBSACCT { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
     }
 }

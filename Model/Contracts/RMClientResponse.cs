@@ -8,7 +8,7 @@ namespace Model
     public class RMClientResponse
     {
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string CSTATUS { get; set; }
@@ -17,12 +17,12 @@ namespace Model
         public string CSENDERMESSAGE { get; set; }
 
         [DataMember]
-        public string DRETURNDATE { get; set; }
+        public DateTime DRETURNDATE { get; set; }
 
         [DataMember]
-        public string PRETURNIMAGE { get; set; }
+        public byte[] PRETURNIMAGE { get; set; }
 
         [DataMember]
-        public string PSENDERIMAGE { get; set; }
+        public byte[] PSENDERIMAGE { get; set; }
     }
 }

@@ -1,20 +1,21 @@
 using System;
 using System.Collections.Generic;
 using System.Runtime.Serialization;
+using System.ComponentModel;
 
 namespace Model
 {
     [DataContract]
-    public class ReceiptRequestEntity
+    public class ReceiptRequestEntity : IEditableObject
     {
         [DataMember]
-        public string Reqcode { get; set; }
+        public int Reqcode { get; set; }
 
         [DataMember]
-        public string Chkimage { get; set; }
+        public byte[] Chkimage { get; set; }
 
         [DataMember]
-        public string Ddconfirmletter { get; set; }
+        public byte[] Ddconfirmletter { get; set; }
 
         [DataMember]
         public string DrawnOnValue { get; set; }
@@ -23,7 +24,7 @@ namespace Model
         public string Clientcode { get; set; }
 
         [DataMember]
-        public string Docimage { get; set; }
+        public byte[] Docimage { get; set; }
 
         [DataMember]
         public string Status { get; set; }
@@ -53,7 +54,7 @@ namespace Model
         public string Pifno { get; set; }
 
         [DataMember]
-        public string BulkUpdate { get; set; }
+        public bool BulkUpdate { get; set; }
 
         [DataMember]
         public string Chequeno { get; set; }
@@ -68,7 +69,7 @@ namespace Model
         public string Tokennumber { get; set; }
 
         [DataMember]
-        public string nUniqAspID { get; set; }
+        public int nUniqAspID { get; set; }
 
         [DataMember]
         public string AccountType { get; set; }
@@ -86,21 +87,46 @@ namespace Model
         public string FirmbankName { get; set; }
 
         [DataMember]
-        public string Image1Visibility { get; set; }
+        public bool Image1Visibility { get; set; }
 
         [DataMember]
-        public string Image3Visibility { get; set; }
+        public bool Image3Visibility { get; set; }
 
         [DataMember]
         public string ImageCheckedBy { get; set; }
 
         [DataMember]
-        public string Requestdate { get; set; }
+        public DateTime Requestdate { get; set; }
 
         [DataMember]
-        public string ShowPIF { get; set; }
+        public bool ShowPIF { get; set; }
 
         [DataMember]
         public string UserAction { get; set; }
+
+        private ReceiptRequestEntity _backup;
+
+        /// <summary>Keeps the current values so that CancelEdit can put them back.</summary>
+        public void BeginEdit()
+        {
+            _backup = (ReceiptRequestEntity)MemberwiseClone();
+        }
+
+        /// <summary>Puts back the values kept by BeginEdit.</summary>
+        public void CancelEdit()
+        {
+            if (_backup == null)
+                return;
+            foreach (var property in typeof(ReceiptRequestEntity).GetProperties())
+                if (property.CanRead && property.CanWrite && property.GetIndexParameters().Length == 0)
+                    property.SetValue(this, property.GetValue(_backup, null), null);
+            _backup = null;
+        }
+
+        /// <summary>Keeps the edited values.</summary>
+        public void EndEdit()
+        {
+            _backup = null;
+        }
     }
 }

@@ -8,9 +8,9 @@ namespace Model
     public class ReciptExsitingSC
     {
         [DataMember]
-        public string NHOREPROCESS { get; set; }
+        public int NHOREPROCESS { get; set; }
 
         [DataMember]
-        public string NREPROCESS { get; set; }
+        public int NREPROCESS { get; set; }
     }
 }

@@ -8,31 +8,31 @@ namespace Model
     public class RelRiskFactParam
     {
         [DataMember]
-        public string Angleselection { get; set; }
+        public int Angleselection { get; set; }
 
         [DataMember]
         public string Backend { get; set; }
 
         [DataMember]
-        public string Balancemargin { get; set; }
+        public int Balancemargin { get; set; }
 
         [DataMember]
         public string Branchcode { get; set; }
 
         [DataMember]
-        public string Cashpayindate { get; set; }
+        public DateTime Cashpayindate { get; set; }
 
         [DataMember]
-        public string ChargeInterest { get; set; }
+        public int ChargeInterest { get; set; }
 
         [DataMember]
-        public string Chargeabove { get; set; }
+        public double Chargeabove { get; set; }
 
         [DataMember]
-        public string ClearStocks { get; set; }
+        public int ClearStocks { get; set; }
 
         [DataMember]
-        public string Clearbalance { get; set; }
+        public int Clearbalance { get; set; }
 
         [DataMember]
         public string Clientcode { get; set; }
@@ -41,10 +41,10 @@ namespace Model
         public string ComFirmnumber { get; set; }
 
         [DataMember]
-        public string Commoditydate { get; set; }
+        public DateTime Commoditydate { get; set; }
 
         [DataMember]
-        public string CreditInterest { get; set; }
+        public int CreditInterest { get; set; }
 
         [DataMember]
         public string Cudsstring { get; set; }
@@ -53,13 +53,13 @@ namespace Model
         public string Datacriteria { get; set; }
 
         [DataMember]
-        public string Datasessionid { get; set; }
+        public short Datasessionid { get; set; }
 
         [DataMember]
         public string Dbfalias { get; set; }
 
         [DataMember]
-        public string Enddate { get; set; }
+        public DateTime Enddate { get; set; }
 
         [DataMember]
         public string ExchangeFilter { get; set; }
@@ -68,10 +68,10 @@ namespace Model
         public string Exchangecode { get; set; }
 
         [DataMember]
-        public string Excludefo { get; set; }
+        public int Excludefo { get; set; }
 
         [DataMember]
-        public string Excludevb { get; set; }
+        public int Excludevb { get; set; }
 
         [DataMember]
         public string Firmnumber { get; set; }
@@ -80,45 +80,45 @@ namespace Model
         public string Firmstring { get; set; }
 
         [DataMember]
-        public string Fopayindate { get; set; }
+        public DateTime Fopayindate { get; set; }
 
         [DataMember]
-        public string Haircut { get; set; }
+        public double Haircut { get; set; }
 
         [DataMember]
-        public string Ignorecusaaccount { get; set; }
+        public int Ignorecusaaccount { get; set; }
 
         [DataMember]
-        public string Ignorespan { get; set; }
+        public int Ignorespan { get; set; }
 
         [DataMember]
-        public string Includemargin { get; set; }
+        public int Includemargin { get; set; }
 
         [DataMember]
         public string Iudsstring { get; set; }
 
         [DataMember]
-        public string Ossalesper { get; set; }
+        public double Ossalesper { get; set; }
 
         [DataMember]
-        public string Productgroup { get; set; }
+        public int Productgroup { get; set; }
 
         [DataMember]
-        public string Profitpercentage { get; set; }
+        public double Profitpercentage { get; set; }
 
         [DataMember]
-        public string Setoff { get; set; }
+        public int Setoff { get; set; }
 
         [DataMember]
-        public string Startdate { get; set; }
+        public DateTime Startdate { get; set; }
 
         [DataMember]
-        public string Transactiondate { get; set; }
+        public DateTime Transactiondate { get; set; }
 
         [DataMember]
-        public string losspercentage { get; set; }
+        public double losspercentage { get; set; }
 
         [DataMember]
-        public string tlCategoryclient { get; set; }
+        public bool tlCategoryclient { get; set; }
     }
 }

@@ -68,7 +68,7 @@ namespace Model
         public string Optionrate14 { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string OldJobbingrate1 { get; set; }
@@ -176,6 +176,6 @@ namespace Model
         public string cvolbrok14 { get; set; }
 
         [DataMember]
-        public string dtvalidupto { get; set; }
+        public DateTime dtvalidupto { get; set; }
     }
 }

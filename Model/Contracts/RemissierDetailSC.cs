@@ -20,7 +20,7 @@ namespace Model
         public string Deltype4 { get; set; }
 
         [DataMember]
-        public string Dtvalidupto { get; set; }
+        public DateTime Dtvalidupto { get; set; }
 
         [DataMember]
         public string Exchcode { get; set; }

@@ -26,7 +26,7 @@ namespace Model
         public string nPTSTMarginperc { get; set; }
 
         [DataMember]
-        public string nSelect { get; set; }
+        public bool nSelect { get; set; }
 
         [DataMember]
         public string NewClient { get; set; }

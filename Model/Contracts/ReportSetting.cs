@@ -8,7 +8,7 @@ namespace Model.Login
     public class ReportSetting
     {
         [DataMember]
-        public string ID { get; set; }
+        public int ID { get; set; }
 
         [DataMember]
         public string GroupHeaderDataBC { get; set; }

@@ -35,7 +35,7 @@ namespace Model
         public string TRDATE { get; set; }
 
         [DataMember]
-        public string DigitalSignCompleted { get; set; }
+        public bool DigitalSignCompleted { get; set; }
 
         [DataMember]
         public string DigitalSignMessage { get; set; }
@@ -164,7 +164,7 @@ namespace Model
         public string UserName { get; set; }
 
         [DataMember]
-        public string lcList { get; set; }
+        public List<List<string>> lcList { get; set; }
 
         [DataMember]
         public string platformmobile { get; set; }
@@ -179,6 +179,6 @@ namespace Model
         public string smsLoginID { get; set; }
 
         [DataMember]
-        public string totalCount { get; set; }
+        public int totalCount { get; set; }
     }
 }

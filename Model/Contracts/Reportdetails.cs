@@ -20,7 +20,7 @@ namespace Model
         public string Endfinancial { get; set; }
 
         [DataMember]
-        public string CheckSelctn { get; set; }
+        public bool CheckSelctn { get; set; }
 
         [DataMember]
         public string Multiselection { get; set; }

@@ -11,6 +11,6 @@ namespace Model
         public string RowState { get; set; }
 
         [DataMember]
-        public string nError { get; set; }
+        public int nError { get; set; }
     }
 }

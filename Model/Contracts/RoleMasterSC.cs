@@ -11,7 +11,7 @@ namespace Model
         public string ROLEFLAG { get; set; }
 
         [DataMember]
-        public string NMENUINDEX { get; set; }
+        public long NMENUINDEX { get; set; }
 
         [DataMember]
         public string NROLEINDEX { get; set; }

@@ -8,22 +8,22 @@ namespace Model
     public class RunningBalanceCriteria
     {
         [DataMember]
-        public string AngleSelection { get; set; }
+        public int AngleSelection { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }
 
         [DataMember]
-        public string tnMarkettype { get; set; }
+        public int tnMarkettype { get; set; }
 
         [DataMember]
-        public string CreditInterest { get; set; }
+        public int CreditInterest { get; set; }
 
         [DataMember]
-        public string Excludefo { get; set; }
+        public int Excludefo { get; set; }
 
         [DataMember]
-        public string Includemargin { get; set; }
+        public int Includemargin { get; set; }
 
         [DataMember]
         public string Intenddate { get; set; }
@@ -32,43 +32,43 @@ namespace Model
         public string Intstartdate { get; set; }
 
         [DataMember]
-        public string Productwise { get; set; }
+        public int Productwise { get; set; }
 
         [DataMember]
         public string SortingBy { get; set; }
 
         [DataMember]
-        public string PageSkipPerClient { get; set; }
+        public int PageSkipPerClient { get; set; }
 
         [DataMember]
         public string SelectionCriteria { get; set; }
 
         [DataMember]
-        public string Chargeabove { get; set; }
+        public int Chargeabove { get; set; }
 
         [DataMember]
-        public string EntireAccounts { get; set; }
+        public int EntireAccounts { get; set; }
 
         [DataMember]
         public string Exchange { get; set; }
 
         [DataMember]
-        public string Setoff { get; set; }
+        public int Setoff { get; set; }
 
         [DataMember]
-        public string ClearBalance { get; set; }
+        public int ClearBalance { get; set; }
 
         [DataMember]
         public string FileName { get; set; }
 
         [DataMember]
-        public string Ignoremutualfund { get; set; }
+        public int Ignoremutualfund { get; set; }
 
         [DataMember]
-        public string NoOfCopies { get; set; }
+        public int NoOfCopies { get; set; }
 
         [DataMember]
-        public string Receiptonrealized { get; set; }
+        public int Receiptonrealized { get; set; }
 
         [DataMember]
         public string ReportType { get; set; }
@@ -77,6 +77,6 @@ namespace Model
         public string _SortingBy { get; set; }
 
         [DataMember]
-        public string tnUsePaymentStop { get; set; }
+        public int tnUsePaymentStop { get; set; }
     }
 }

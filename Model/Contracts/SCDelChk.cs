@@ -8,16 +8,16 @@ namespace Model
     public class SCDelChk
     {
         [DataMember]
-        public string Active { get; set; }
+        public bool Active { get; set; }
 
         [DataMember]
         public string CDELIVERY { get; set; }
 
         [DataMember]
-        public string MarkDel { get; set; }
+        public bool MarkDel { get; set; }
 
         [DataMember]
-        public string NMISMATCHQTY { get; set; }
+        public int NMISMATCHQTY { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }

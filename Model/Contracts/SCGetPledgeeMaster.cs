@@ -8,19 +8,19 @@ namespace Model
     public class SCGetPledgeeMaster
     {
         [DataMember]
-        public string nproductcode { get; set; }
+        public int nproductcode { get; set; }
 
         [DataMember]
         public string DPCode { get; set; }
 
         [DataMember]
-        public string dclosuredate { get; set; }
+        public DateTime dclosuredate { get; set; }
 
         [DataMember]
         public string iCCMCCCODE { get; set; }
 
         [DataMember]
-        public string nFundedstock { get; set; }
+        public int nFundedstock { get; set; }
 
         [DataMember]
         public string DPID { get; set; }
@@ -32,10 +32,10 @@ namespace Model
         public string PledgeeName { get; set; }
 
         [DataMember]
-        public string nexchangemargin { get; set; }
+        public int nexchangemargin { get; set; }
 
         [DataMember]
-        public string nfundingallowed { get; set; }
+        public double nfundingallowed { get; set; }
 
         [DataMember]
         public string icuact { get; set; }

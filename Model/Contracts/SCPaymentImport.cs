@@ -23,13 +23,13 @@ namespace Model
         public string icvoucherno { get; set; }
 
         [DataMember]
-        public string inSelected { get; set; }
+        public int inSelected { get; set; }
 
         [DataMember]
-        public string inamount { get; set; }
+        public decimal inamount { get; set; }
 
         [DataMember]
-        public string infundamount { get; set; }
+        public decimal infundamount { get; set; }
 
         [DataMember]
         public string iccFiller4 { get; set; }
@@ -56,7 +56,7 @@ namespace Model
         public string ChqBounceDesc { get; set; }
 
         [DataMember]
-        public string SourceUpdated { get; set; }
+        public bool SourceUpdated { get; set; }
 
         [DataMember]
         public string icbankreco { get; set; }
@@ -104,7 +104,7 @@ namespace Model
         public string incFiller6 { get; set; }
 
         [DataMember]
-        public string Charges { get; set; }
+        public int Charges { get; set; }
 
         [DataMember]
         public string isError { get; set; }

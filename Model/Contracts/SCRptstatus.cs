@@ -14,13 +14,13 @@ namespace Model
         public string CDESCRIPTION { get; set; }
 
         [DataMember]
-        public string SourceUpdate { get; set; }
+        public bool SourceUpdate { get; set; }
 
         [DataMember]
         public string CVALUE { get; set; }
 
         [DataMember]
-        public string NSUCCESS { get; set; }
+        public int NSUCCESS { get; set; }
 
         [DataMember]
         public string CSUCCESS { get; set; }

@@ -35,7 +35,7 @@ namespace Model
         public string tcSeriestag { get; set; }
 
         [DataMember]
-        public string tnIgnoreOpening { get; set; }
+        public int tnIgnoreOpening { get; set; }
 
         [DataMember]
         public string tnProductcode { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string icdrcrindicator { get; set; }
 
         [DataMember]
-        public string inSelected { get; set; }
+        public int inSelected { get; set; }
 
         [DataMember]
         public string inamount { get; set; }
@@ -20,7 +20,7 @@ namespace Model
         public string icvoucherno { get; set; }
 
         [DataMember]
-        public string SourceUpdated { get; set; }
+        public bool SourceUpdated { get; set; }
 
         [DataMember]
         public string icstatus { get; set; }

@@ -8,19 +8,19 @@ namespace Model
     public class ScReciptImport
     {
         [DataMember]
-        public string inSelected { get; set; }
+        public int inSelected { get; set; }
 
         [DataMember]
-        public string inAmount { get; set; }
+        public decimal inAmount { get; set; }
 
         [DataMember]
         public string icVoucherNo { get; set; }
 
         [DataMember]
-        public string inDepositamount { get; set; }
+        public decimal inDepositamount { get; set; }
 
         [DataMember]
-        public string SourceUpdated { get; set; }
+        public bool SourceUpdated { get; set; }
 
         [DataMember]
         public string icAccountNumber { get; set; }
@@ -44,7 +44,7 @@ namespace Model
         public string icStatus { get; set; }
 
         [DataMember]
-        public string AtomBankupdate { get; set; }
+        public bool AtomBankupdate { get; set; }
 
         [DataMember]
         public string ModeofTransfer { get; set; }

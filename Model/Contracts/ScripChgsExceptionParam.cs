@@ -11,7 +11,7 @@ namespace Model
         public string CSYMBOL { get; set; }
 
         [DataMember]
-        public string DVALIDUPTO { get; set; }
+        public DateTime DVALIDUPTO { get; set; }
 
         [DataMember]
         public string NFUTCHARGES { get; set; }
@@ -44,33 +44,33 @@ namespace Model
         public string icscripcode { get; set; }
 
         [DataMember]
-        public string idOldstartdate { get; set; }
+        public DateTime idOldstartdate { get; set; }
 
         [DataMember]
-        public string idRecorddate { get; set; }
+        public DateTime idRecorddate { get; set; }
 
         [DataMember]
-        public string idenddate { get; set; }
+        public DateTime idenddate { get; set; }
 
         [DataMember]
-        public string idstartdate { get; set; }
+        public DateTime idstartdate { get; set; }
 
         [DataMember]
-        public string inCutoffrate { get; set; }
+        public double inCutoffrate { get; set; }
 
         [DataMember]
-        public string inblockpercentage { get; set; }
+        public double inblockpercentage { get; set; }
 
         [DataMember]
-        public string inonlyledgercredit { get; set; }
+        public double inonlyledgercredit { get; set; }
 
         [DataMember]
-        public string inonlypoaclients { get; set; }
+        public double inonlypoaclients { get; set; }
 
         [DataMember]
-        public string inoptionselected { get; set; }
+        public int inoptionselected { get; set; }
 
         [DataMember]
-        public string inpurchaserate { get; set; }
+        public double inpurchaserate { get; set; }
     }
 }

@@ -11,10 +11,10 @@ namespace Model
         public string CALLOC { get; set; }
 
         [DataMember]
-        public string NSTARTRATIO { get; set; }
+        public double NSTARTRATIO { get; set; }
 
         [DataMember]
-        public string tdValiduptodt { get; set; }
+        public DateTime tdValiduptodt { get; set; }
 
         [DataMember]
         public string CSCRIPNAME { get; set; }
@@ -23,10 +23,10 @@ namespace Model
         public string CSYMBOL { get; set; }
 
         [DataMember]
-        public string NENDRATIO { get; set; }
+        public double NENDRATIO { get; set; }
 
         [DataMember]
-        public string tdStartdt { get; set; }
+        public DateTime tdStartdt { get; set; }
 
         [DataMember]
         public string CISINCODE { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string CScripName { get; set; }
 
         [DataMember]
-        public string NCapital { get; set; }
+        public double NCapital { get; set; }
 
         [DataMember]
         public string CSymbol { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string AngleSelcn { get; set; }
+        public int AngleSelcn { get; set; }
 
         [DataMember]
         public string ClientName { get; set; }

@@ -11,28 +11,28 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string rowhandle { get; set; }
+        public int rowhandle { get; set; }
 
         [DataMember]
-        public string ChangedStatus { get; set; }
+        public bool ChangedStatus { get; set; }
 
         [DataMember]
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string DVALIDITYDATE { get; set; }
+        public DateTime? DVALIDITYDATE { get; set; }
 
         [DataMember]
-        public string NDELRECORD { get; set; }
+        public int NDELRECORD { get; set; }
 
         [DataMember]
-        public string NDPNORMALHAIRCUT { get; set; }
+        public int NDPNORMALHAIRCUT { get; set; }
 
         [DataMember]
-        public string NDPSHORTHAIRCUT { get; set; }
+        public int NDPSHORTHAIRCUT { get; set; }
 
         [DataMember]
-        public string NHAIRCUT { get; set; }
+        public int NHAIRCUT { get; set; }
 
         [DataMember]
         public string RowState { get; set; }

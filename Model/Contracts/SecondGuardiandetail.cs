@@ -8,7 +8,7 @@ namespace Model
     public class SecondGuardiandetail
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string IsEnable { get; set; }
@@ -44,7 +44,7 @@ namespace Model
         public string c2ndgudiantel3 { get; set; }
 
         [DataMember]
-        public string C2ndguardianpincode { get; set; }
+        public int C2ndguardianpincode { get; set; }
 
         [DataMember]
         public string C2ndguardianprefix { get; set; }

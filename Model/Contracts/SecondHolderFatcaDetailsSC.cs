@@ -8,7 +8,7 @@ namespace Model
     public class SecondHolderFatcaDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string SHCorpServicesCode { get; set; }
@@ -92,13 +92,13 @@ namespace Model
         public string TaxPayReasonSH1Desc { get; set; }
 
         [DataMember]
-        public string InSHPerResident { get; set; }
+        public bool InSHPerResident { get; set; }
 
         [DataMember]
-        public string InSHUSCitizen { get; set; }
+        public bool InSHUSCitizen { get; set; }
 
         [DataMember]
-        public string InSHUSResident { get; set; }
+        public bool InSHUSResident { get; set; }
 
         [DataMember]
         public string SHListedExch { get; set; }
@@ -144,5 +144,8 @@ namespace Model
 
         [DataMember]
         public string dtcrsdeclarationSH { get; set; }
+
+        [DataMember]
+        public string SHListedExchName { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class SecondndNomineeDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string C2ndnomineepanno { get; set; }
@@ -17,7 +17,7 @@ namespace Model
         public string c2ndNomineeProofID { get; set; }
 
         [DataMember]
-        public string n2ndNnmonineeminorflag { get; set; }
+        public int n2ndNnmonineeminorflag { get; set; }
 
         [DataMember]
         public string IsEnable { get; set; }

@@ -23,7 +23,7 @@ namespace Model
         public string cOdindietflag { get; set; }
 
         [DataMember]
-        public string Dtclosuredate { get; set; }
+        public DateTime Dtclosuredate { get; set; }
 
         [DataMember]
         public string cPanstatus { get; set; }

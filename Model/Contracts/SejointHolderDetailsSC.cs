@@ -8,7 +8,7 @@ namespace Model
     public class SejointHolderDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string CSeHolCity { get; set; }

@@ -8,12 +8,12 @@ namespace Model
     public class SeriesSeriesPointsAction
     {
         [DataMember]
-        public string DelayPercentage { get; set; }
+        public int DelayPercentage { get; set; }
 
         [DataMember]
-        public string EqualSpeed { get; set; }
+        public bool EqualSpeed { get; set; }
 
         [DataMember]
-        public string Sequential { get; set; }
+        public bool Sequential { get; set; }
     }
 }

@@ -20,19 +20,19 @@ namespace Model
         public string Product { get; set; }
 
         [DataMember]
-        public string TblClientCollateral { get; set; }
+        public System.Data.DataTable TblClientCollateral { get; set; }
 
         [DataMember]
-        public string TblClientSebiMTF { get; set; }
+        public System.Data.DataTable TblClientSebiMTF { get; set; }
 
         [DataMember]
-        public string TblFDRCollateral { get; set; }
+        public System.Data.DataTable TblFDRCollateral { get; set; }
 
         [DataMember]
-        public string TblOpenDt { get; set; }
+        public System.Data.DataTable TblOpenDt { get; set; }
 
         [DataMember]
-        public string TblStrike { get; set; }
+        public System.Data.DataTable TblStrike { get; set; }
 
         [DataMember]
         public string AsonDate { get; set; }
@@ -56,28 +56,28 @@ namespace Model
         public string FutHawalaRate { get; set; }
 
         [DataMember]
-        public string IncIgTrd { get; set; }
+        public bool IncIgTrd { get; set; }
 
         [DataMember]
-        public string Inclautofile { get; set; }
+        public bool Inclautofile { get; set; }
 
         [DataMember]
-        public string Inclquantity { get; set; }
+        public bool Inclquantity { get; set; }
 
         [DataMember]
         public string LedgerDate { get; set; }
 
         [DataMember]
-        public string ModFacVal { get; set; }
+        public bool ModFacVal { get; set; }
 
         [DataMember]
         public string NSEEXERVTParam { get; set; }
 
         [DataMember]
-        public string ODDigitPerct { get; set; }
+        public int ODDigitPerct { get; set; }
 
         [DataMember]
-        public string ParSett { get; set; }
+        public bool ParSett { get; set; }
 
         [DataMember]
         public string PreviousDate { get; set; }
@@ -98,6 +98,6 @@ namespace Model
         public string UDS2 { get; set; }
 
         [DataMember]
-        public string suspAccList { get; set; }
+        public System.Data.DataTable suspAccList { get; set; }
     }
 }

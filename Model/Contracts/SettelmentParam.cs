@@ -17,7 +17,7 @@ namespace Model
         public string ClearingExchange { get; set; }
 
         [DataMember]
-        public string Clearvallan { get; set; }
+        public long Clearvallan { get; set; }
 
         [DataMember]
         public string icautocreate { get; set; }
@@ -62,9 +62,9 @@ namespace Model
         public string idpayoutdates { get; set; }
 
         [DataMember]
-        public string insettlevallan { get; set; }
+        public long insettlevallan { get; set; }
 
         [DataMember]
-        public string invallan { get; set; }
+        public long invallan { get; set; }
     }
 }

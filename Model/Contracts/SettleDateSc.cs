@@ -8,12 +8,12 @@ namespace Model
     public class SettleDateSc
     {
         [DataMember]
-        public string DSTARTDATE { get; set; }
+        public DateTime DSTARTDATE { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }
 
         [DataMember]
-        public string DENDDATE { get; set; }
+        public DateTime DENDDATE { get; set; }
     }
 }

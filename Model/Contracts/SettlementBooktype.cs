@@ -17,6 +17,6 @@ namespace Model
         public string BookType { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public int NSelect { get; set; }
     }
 }

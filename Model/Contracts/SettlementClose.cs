@@ -11,10 +11,10 @@ namespace Model
         public string BookType { get; set; }
 
         [DataMember]
-        public string ShowMismatch { get; set; }
+        public bool ShowMismatch { get; set; }
 
         [DataMember]
-        public string tnAngleSelection { get; set; }
+        public int tnAngleSelection { get; set; }
 
         [DataMember]
         public string Auctionstr { get; set; }
@@ -35,25 +35,25 @@ namespace Model
         public string Reversalstr { get; set; }
 
         [DataMember]
-        public string Settlement { get; set; }
+        public int Settlement { get; set; }
 
         [DataMember]
-        public string Auctionint { get; set; }
+        public int Auctionint { get; set; }
 
         [DataMember]
         public string BuyInAcc { get; set; }
 
         [DataMember]
-        public string CloseOutint { get; set; }
+        public int CloseOutint { get; set; }
 
         [DataMember]
         public string PAYOUT_DATE_S { get; set; }
 
         [DataMember]
-        public string Provisionalint { get; set; }
+        public int Provisionalint { get; set; }
 
         [DataMember]
-        public string Reversalint { get; set; }
+        public int Reversalint { get; set; }
 
         [DataMember]
         public string tcOperation { get; set; }
@@ -62,9 +62,9 @@ namespace Model
         public string tdTransactiondate { get; set; }
 
         [DataMember]
-        public string tnAuctionExch { get; set; }
+        public int tnAuctionExch { get; set; }
 
         [DataMember]
-        public string tnReconciliation { get; set; }
+        public int tnReconciliation { get; set; }
     }
 }

@@ -11,6 +11,6 @@ namespace Model
         public string CLIENTNAME { get; set; }
 
         [DataMember]
-        public string MISMATCH { get; set; }
+        public int MISMATCH { get; set; }
     }
 }

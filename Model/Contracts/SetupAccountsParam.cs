@@ -137,6 +137,6 @@ namespace Model
         public string inaccounttype { get; set; }
 
         [DataMember]
-        public string inpincode { get; set; }
+        public double inpincode { get; set; }
     }
 }

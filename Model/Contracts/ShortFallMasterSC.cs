@@ -17,6 +17,6 @@ namespace Model
         public string nCollatralPercent { get; set; }
 
         [DataMember]
-        public string nIncludePOAStock { get; set; }
+        public double nIncludePOAStock { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class ShortageDeliveryEntity
     {
         [DataMember]
-        public string AngleSelection { get; set; }
+        public int AngleSelection { get; set; }
 
         [DataMember]
         public string OperatorCriteria { get; set; }
@@ -44,16 +44,16 @@ namespace Model
         public string TransactionType { get; set; }
 
         [DataMember]
-        public string FutureGroup { get; set; }
+        public bool FutureGroup { get; set; }
 
         [DataMember]
-        public string MrgnStk { get; set; }
+        public int MrgnStk { get; set; }
 
         [DataMember]
         public string MultipleExchange { get; set; }
 
         [DataMember]
-        public string NoOfCopies { get; set; }
+        public short NoOfCopies { get; set; }
 
         [DataMember]
         public string OrderBy { get; set; }
@@ -62,34 +62,34 @@ namespace Model
         public string ReportType { get; set; }
 
         [DataMember]
-        public string ShortageToFromExch { get; set; }
+        public int ShortageToFromExch { get; set; }
 
         [DataMember]
         public string tdMarketdate { get; set; }
 
         [DataMember]
-        public string tlDeductrepledge { get; set; }
+        public bool tlDeductrepledge { get; set; }
 
         [DataMember]
-        public string tnAddbacktopoa { get; set; }
+        public int tnAddbacktopoa { get; set; }
 
         [DataMember]
-        public string tnAscendingOrder { get; set; }
+        public int tnAscendingOrder { get; set; }
 
         [DataMember]
-        public string tnGrosslevelRRQ { get; set; }
+        public int tnGrosslevelRRQ { get; set; }
 
         [DataMember]
-        public string tnIncludeNonPoastocks { get; set; }
+        public int tnIncludeNonPoastocks { get; set; }
 
         [DataMember]
-        public string tnMarketHoursPayin { get; set; }
+        public int tnMarketHoursPayin { get; set; }
 
         [DataMember]
-        public string tnUseAgreementnumber { get; set; }
+        public int tnUseAgreementnumber { get; set; }
 
         [DataMember]
-        public string Exportearlypayinfile { get; set; }
+        public int Exportearlypayinfile { get; set; }
 
         [DataMember]
         public string MultipleGroup { get; set; }
@@ -98,7 +98,7 @@ namespace Model
         public string OperationName { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime? TransactionDate { get; set; }
 
         [DataMember]
         public string TransactionTypeName { get; set; }
@@ -125,12 +125,18 @@ namespace Model
         public string tccsvfilename { get; set; }
 
         [DataMember]
-        public string tdPrevtransactiondate { get; set; }
+        public DateTime tdPrevtransactiondate { get; set; }
 
         [DataMember]
-        public string tdRepledgeexecutiondate { get; set; }
+        public DateTime tdRepledgeexecutiondate { get; set; }
 
         [DataMember]
-        public string tnEncyrption { get; set; }
+        public int tnEncyrption { get; set; }
+
+        /// <summary>A copy of this entity, with the same values.</summary>
+        public ShortageDeliveryEntity CreateCopy()
+        {
+            return (ShortageDeliveryEntity)MemberwiseClone();
+        }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string GridExpand { get; set; }
+        public bool GridExpand { get; set; }
 
         [DataMember]
         public string Mobile { get; set; }

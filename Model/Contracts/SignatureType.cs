@@ -7,9 +7,13 @@ namespace Model
     [DataContract]
     public enum SignatureType
     {
-        [EnumMember] NONE,
-        [EnumMember] Both,
-        [EnumMember] Organization,
-        [EnumMember] Personal
+        [EnumMember]
+        NONE,
+        [EnumMember]
+        Both,
+        [EnumMember]
+        Organization,
+        [EnumMember]
+        Personal
     }
 }

@@ -11,10 +11,10 @@ namespace Model
         public string cChargeCode { get; set; }
 
         [DataMember]
-        public string nInitialMargin { get; set; }
+        public bool nInitialMargin { get; set; }
 
         [DataMember]
-        public string nMTMMargin { get; set; }
+        public bool nMTMMargin { get; set; }
 
         [DataMember]
         public string EXCHCODE { get; set; }

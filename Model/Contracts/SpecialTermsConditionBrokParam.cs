@@ -86,75 +86,75 @@ namespace Model
         public string icvsqaurers { get; set; }
 
         [DataMember]
-        public string inbrokrate { get; set; }
+        public double inbrokrate { get; set; }
 
         [DataMember]
-        public string indbrokrate { get; set; }
+        public double indbrokrate { get; set; }
 
         [DataMember]
-        public string indelrate { get; set; }
+        public double indelrate { get; set; }
 
         [DataMember]
-        public string indelrate1 { get; set; }
+        public double indelrate1 { get; set; }
 
         [DataMember]
-        public string indelrate2 { get; set; }
+        public double indelrate2 { get; set; }
 
         [DataMember]
-        public string indelrate3 { get; set; }
+        public double indelrate3 { get; set; }
 
         [DataMember]
-        public string indsquare { get; set; }
+        public double indsquare { get; set; }
 
         [DataMember]
-        public string inentireclients { get; set; }
+        public double inentireclients { get; set; }
 
         [DataMember]
-        public string infuturesrate { get; set; }
+        public double infuturesrate { get; set; }
 
         [DataMember]
-        public string infuturesrate1 { get; set; }
+        public double infuturesrate1 { get; set; }
 
         [DataMember]
-        public string infuturesrate2 { get; set; }
+        public double infuturesrate2 { get; set; }
 
         [DataMember]
-        public string infuturesrate3 { get; set; }
+        public double infuturesrate3 { get; set; }
 
         [DataMember]
-        public string inopenpos { get; set; }
+        public double inopenpos { get; set; }
 
         [DataMember]
-        public string inoptionrate { get; set; }
+        public double inoptionrate { get; set; }
 
         [DataMember]
-        public string inoptionrate1 { get; set; }
+        public double inoptionrate1 { get; set; }
 
         [DataMember]
-        public string inoptionrate2 { get; set; }
+        public double inoptionrate2 { get; set; }
 
         [DataMember]
-        public string inoptionrate3 { get; set; }
+        public double inoptionrate3 { get; set; }
 
         [DataMember]
-        public string inproductcode { get; set; }
+        public double inproductcode { get; set; }
 
         [DataMember]
-        public string insettlement { get; set; }
+        public double insettlement { get; set; }
 
         [DataMember]
-        public string insubrate { get; set; }
+        public double insubrate { get; set; }
 
         [DataMember]
-        public string insubrate1 { get; set; }
+        public double insubrate1 { get; set; }
 
         [DataMember]
-        public string insubrate2 { get; set; }
+        public double insubrate2 { get; set; }
 
         [DataMember]
-        public string insubrate3 { get; set; }
+        public double insubrate3 { get; set; }
 
         [DataMember]
-        public string invsquare { get; set; }
+        public double invsquare { get; set; }
     }
 }

@@ -32,13 +32,13 @@ namespace Model
         public string CREFERENCE { get; set; }
 
         [DataMember]
-        public string NFROMTURNOVER { get; set; }
+        public double NFROMTURNOVER { get; set; }
 
         [DataMember]
-        public string NPERCENTAGE { get; set; }
+        public double NPERCENTAGE { get; set; }
 
         [DataMember]
-        public string NTOTURNOVER { get; set; }
+        public double NTOTURNOVER { get; set; }
 
         [DataMember]
         public string icNewTerminalid { get; set; }

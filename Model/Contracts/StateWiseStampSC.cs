@@ -14,54 +14,54 @@ namespace Model
         public string Cstate { get; set; }
 
         [DataMember]
-        public string ingstapplicable { get; set; }
+        public int ingstapplicable { get; set; }
 
         [DataMember]
         public string Ccashsearchcode { get; set; }
 
         [DataMember]
-        public string NDAYMAXIMUMAMOUNT { get; set; }
+        public int NDAYMAXIMUMAMOUNT { get; set; }
 
         [DataMember]
-        public string NDAYMINIMUMAMOUNT { get; set; }
+        public int NDAYMINIMUMAMOUNT { get; set; }
 
         [DataMember]
         public string cExchcode { get; set; }
 
         [DataMember]
-        public string nAgriJobstampcharges { get; set; }
+        public int nAgriJobstampcharges { get; set; }
 
         [DataMember]
-        public string nBondDeliverystampcharges { get; set; }
+        public int nBondDeliverystampcharges { get; set; }
 
         [DataMember]
-        public string nBondDeliverystampocharges { get; set; }
+        public int nBondDeliverystampocharges { get; set; }
 
         [DataMember]
-        public string nBondJobstampcharges { get; set; }
+        public int nBondJobstampcharges { get; set; }
 
         [DataMember]
-        public string nBondJobstampocharges { get; set; }
+        public int nBondJobstampocharges { get; set; }
 
         [DataMember]
-        public string nDeliverystampcharges { get; set; }
+        public double nDeliverystampcharges { get; set; }
 
         [DataMember]
-        public string nDeliverystampocharges { get; set; }
+        public double nDeliverystampocharges { get; set; }
 
         [DataMember]
-        public string nJobstampcharges { get; set; }
+        public double nJobstampcharges { get; set; }
 
         [DataMember]
-        public string nJobstampocharges { get; set; }
+        public double nJobstampocharges { get; set; }
 
         [DataMember]
-        public string nMaximumamount { get; set; }
+        public double nMaximumamount { get; set; }
 
         [DataMember]
-        public string nMinimumamount { get; set; }
+        public double nMinimumamount { get; set; }
 
         [DataMember]
-        public string nRecordstatus { get; set; }
+        public int nRecordstatus { get; set; }
     }
 }

@@ -8,12 +8,12 @@ namespace Model
     public class StringArr
     {
         [DataMember]
-        public string strArr { get; set; }
+        public List<string> strArr { get; set; }
 
         [DataMember]
-        public string IntArr { get; set; }
+        public List<int> IntArr { get; set; }
 
         [DataMember]
-        public string doublearr { get; set; }
+        public List<double> doublearr { get; set; }
     }
 }

@@ -56,16 +56,16 @@ namespace Model
         public string Csubrokname14 { get; set; }
 
         [DataMember]
-        public string Deliveryrate11 { get; set; }
+        public double Deliveryrate11 { get; set; }
 
         [DataMember]
-        public string Deliveryrate12 { get; set; }
+        public double Deliveryrate12 { get; set; }
 
         [DataMember]
-        public string Deliveryrate13 { get; set; }
+        public double Deliveryrate13 { get; set; }
 
         [DataMember]
-        public string Deliveryrate14 { get; set; }
+        public double Deliveryrate14 { get; set; }
 
         [DataMember]
         public string Deltype11 { get; set; }
@@ -101,28 +101,28 @@ namespace Model
         public string Futtype14 { get; set; }
 
         [DataMember]
-        public string Futuresrate11 { get; set; }
+        public double Futuresrate11 { get; set; }
 
         [DataMember]
-        public string Futuresrate12 { get; set; }
+        public double Futuresrate12 { get; set; }
 
         [DataMember]
-        public string Futuresrate13 { get; set; }
+        public double Futuresrate13 { get; set; }
 
         [DataMember]
-        public string Futuresrate14 { get; set; }
+        public double Futuresrate14 { get; set; }
 
         [DataMember]
-        public string Jobbingrate11 { get; set; }
+        public double Jobbingrate11 { get; set; }
 
         [DataMember]
-        public string Jobbingrate12 { get; set; }
+        public double Jobbingrate12 { get; set; }
 
         [DataMember]
-        public string Jobbingrate13 { get; set; }
+        public double Jobbingrate13 { get; set; }
 
         [DataMember]
-        public string Jobbingrate14 { get; set; }
+        public double Jobbingrate14 { get; set; }
 
         [DataMember]
         public string Jobbingtype11 { get; set; }
@@ -137,16 +137,16 @@ namespace Model
         public string Jobbingtype14 { get; set; }
 
         [DataMember]
-        public string Optionrate11 { get; set; }
+        public double Optionrate11 { get; set; }
 
         [DataMember]
-        public string Optionrate12 { get; set; }
+        public double Optionrate12 { get; set; }
 
         [DataMember]
-        public string Optionrate13 { get; set; }
+        public double Optionrate13 { get; set; }
 
         [DataMember]
-        public string Optionrate14 { get; set; }
+        public double Optionrate14 { get; set; }
 
         [DataMember]
         public string Optiontype11 { get; set; }

@@ -11,10 +11,10 @@ namespace Model
         public string NROWNUMBER { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string NSUBPRODUCTCODE { get; set; }
+        public int NSUBPRODUCTCODE { get; set; }
 
         [DataMember]
         public string CPRODUCTDESCRIPTION { get; set; }

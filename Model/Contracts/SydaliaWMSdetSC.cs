@@ -11,7 +11,7 @@ namespace Model
         public string CWMSFLAG { get; set; }
 
         [DataMember]
-        public string CHANGEFLAG { get; set; }
+        public bool CHANGEFLAG { get; set; }
 
         [DataMember]
         public string CCLIDPCODE { get; set; }

@@ -35,7 +35,7 @@ namespace Model
         public string DeliveryClientCode { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string TerminalName { get; set; }
@@ -68,16 +68,16 @@ namespace Model
         public string IntenalTerminal { get; set; }
 
         [DataMember]
-        public string LeftChar { get; set; }
+        public int LeftChar { get; set; }
 
         [DataMember]
         public string PerticularProduct { get; set; }
 
         [DataMember]
-        public string ProductDescription { get; set; }
+        public int ProductDescription { get; set; }
 
         [DataMember]
-        public string RightChar { get; set; }
+        public int RightChar { get; set; }
 
         [DataMember]
         public string TransactionBeginWith { get; set; }

@@ -8,13 +8,13 @@ namespace Model
     public class ThirdGuardiandetails
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string c3rdgudianname { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string c3rdgudianaddress1 { get; set; }

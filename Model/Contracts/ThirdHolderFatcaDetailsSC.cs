@@ -8,7 +8,7 @@ namespace Model
     public class ThirdHolderFatcaDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string THAddressTypeCode { get; set; }
@@ -92,13 +92,13 @@ namespace Model
         public string TaxPayReasonTH1Desc { get; set; }
 
         [DataMember]
-        public string InTHPerResident { get; set; }
+        public bool InTHPerResident { get; set; }
 
         [DataMember]
-        public string InTHUSCitizen { get; set; }
+        public bool InTHUSCitizen { get; set; }
 
         [DataMember]
-        public string InTHUSResident { get; set; }
+        public bool InTHUSResident { get; set; }
 
         [DataMember]
         public string THListedExch { get; set; }
@@ -144,5 +144,8 @@ namespace Model
 
         [DataMember]
         public string dtcrsdeclarationTH { get; set; }
+
+        [DataMember]
+        public string THListedExchName { get; set; }
     }
 }

@@ -8,13 +8,13 @@ namespace Model
     public class ThirdNomineeDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string c3rdNomineeProofID { get; set; }
 
         [DataMember]
-        public string n3rdNnmonineeminorflag { get; set; }
+        public int n3rdNnmonineeminorflag { get; set; }
 
         [DataMember]
         public string C3rdnomineeaddress1 { get; set; }
@@ -59,7 +59,7 @@ namespace Model
         public string C3rdnomineetel3 { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string Masked3rdNomineepan { get; set; }

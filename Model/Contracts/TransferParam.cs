@@ -17,7 +17,7 @@ namespace Model
         public string sattlementNo { get; set; }
 
         [DataMember]
-        public string transferDate { get; set; }
+        public DateTime transferDate { get; set; }
 
         [DataMember]
         public string transferReason { get; set; }

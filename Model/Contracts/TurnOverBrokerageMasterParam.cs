@@ -41,19 +41,19 @@ namespace Model
         public string icuseraction { get; set; }
 
         [DataMember]
-        public string incontractbrok { get; set; }
+        public double incontractbrok { get; set; }
 
         [DataMember]
-        public string incrossbrokapply { get; set; }
+        public double incrossbrokapply { get; set; }
 
         [DataMember]
-        public string infreedeliveryvolume { get; set; }
+        public double infreedeliveryvolume { get; set; }
 
         [DataMember]
-        public string infreeintradayvolume { get; set; }
+        public double infreeintradayvolume { get; set; }
 
         [DataMember]
-        public string inmonthlycharges { get; set; }
+        public double inmonthlycharges { get; set; }
 
         [DataMember]
         public string icdevice { get; set; }

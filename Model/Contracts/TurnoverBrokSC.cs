@@ -8,7 +8,7 @@ namespace Model
     public class TurnoverBrokSC
     {
         [DataMember]
-        public string Dtturnvalidupto { get; set; }
+        public DateTime Dtturnvalidupto { get; set; }
 
         [DataMember]
         public string Cexchange { get; set; }
@@ -17,7 +17,7 @@ namespace Model
         public string Cbooktypecode { get; set; }
 
         [DataMember]
-        public string NProductcode { get; set; }
+        public int NProductcode { get; set; }
 
         [DataMember]
         public string Cturnbrokcode { get; set; }
@@ -29,9 +29,9 @@ namespace Model
         public string Cproddesc { get; set; }
 
         [DataMember]
-        public string NBroktransno { get; set; }
+        public int NBroktransno { get; set; }
 
         [DataMember]
-        public string Rowid { get; set; }
+        public int Rowid { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string OOWNCODE { get; set; }
 
         [DataMember]
-        public string AngleSelection { get; set; }
+        public int AngleSelection { get; set; }
 
         [DataMember]
         public string BrCode { get; set; }
@@ -20,16 +20,16 @@ namespace Model
         public string ProductCode { get; set; }
 
         [DataMember]
-        public string FormType { get; set; }
+        public FormTypeName FormType { get; set; }
 
         [DataMember]
-        public string ClientAngleSelection { get; set; }
+        public int ClientAngleSelection { get; set; }
 
         [DataMember]
-        public string EntireAccounts { get; set; }
+        public int EntireAccounts { get; set; }
 
         [DataMember]
-        public string POADate { get; set; }
+        public DateTime POADate { get; set; }
 
         [DataMember]
         public string FirmNumber { get; set; }
@@ -41,19 +41,19 @@ namespace Model
         public string ClientFilter { get; set; }
 
         [DataMember]
-        public string Onlymismatch { get; set; }
+        public int Onlymismatch { get; set; }
 
         [DataMember]
-        public string OpCriteria { get; set; }
+        public int OpCriteria { get; set; }
 
         [DataMember]
         public string ScripFilter { get; set; }
 
         [DataMember]
-        public string CurrentFirm { get; set; }
+        public int CurrentFirm { get; set; }
 
         [DataMember]
-        public string PageSkipPerClient { get; set; }
+        public int PageSkipPerClient { get; set; }
 
         [DataMember]
         public string FileName { get; set; }
@@ -62,7 +62,7 @@ namespace Model
         public string IsDashBoad { get; set; }
 
         [DataMember]
-        public string NoOfCopies { get; set; }
+        public int NoOfCopies { get; set; }
 
         [DataMember]
         public string ReportType { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string ScripCode { get; set; }
 
         [DataMember]
-        public string GridExpand { get; set; }
+        public bool GridExpand { get; set; }
 
         [DataMember]
         public string CBRANCHCODE { get; set; }

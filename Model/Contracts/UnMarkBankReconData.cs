@@ -8,7 +8,7 @@ namespace Model
     public class UnMarkBankReconData
     {
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }
@@ -29,13 +29,13 @@ namespace Model
         public string ExchangeCode { get; set; }
 
         [DataMember]
-        public string IsFileExists { get; set; }
+        public bool IsFileExists { get; set; }
 
         [DataMember]
         public string Reason { get; set; }
 
         [DataMember]
-        public string isMutualFund { get; set; }
+        public bool isMutualFund { get; set; }
 
         [DataMember]
         public string BankName { get; set; }

@@ -7,7 +7,9 @@ namespace Model
     [DataContract]
     public enum UtilitySC
     {
-        [EnumMember] ContractFileGenerationSc,
-        [EnumMember] LienPayinPayoutSC
+        [EnumMember]
+        ContractFileGenerationSc,
+        [EnumMember]
+        LienPayinPayoutSC
     }
 }

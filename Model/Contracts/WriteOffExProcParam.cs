@@ -8,7 +8,7 @@ namespace Model
     public class WriteOffExProcParam
     {
         [DataMember]
-        public string infilegeneration { get; set; }
+        public int infilegeneration { get; set; }
 
         [DataMember]
         public string icaccountcode { get; set; }
@@ -74,30 +74,30 @@ namespace Model
         public string idstartpledgedate { get; set; }
 
         [DataMember]
-        public string inentirebranch { get; set; }
+        public int inentirebranch { get; set; }
 
         [DataMember]
-        public string inentireproduct { get; set; }
+        public int inentireproduct { get; set; }
 
         [DataMember]
-        public string inpledgepercentage { get; set; }
+        public double inpledgepercentage { get; set; }
 
         [DataMember]
-        public string inpledgerateperentry { get; set; }
+        public double inpledgerateperentry { get; set; }
 
         [DataMember]
         public string inproductcode { get; set; }
 
         [DataMember]
-        public string insinglecompany { get; set; }
+        public int insinglecompany { get; set; }
 
         [DataMember]
-        public string inunpledgepercentage { get; set; }
+        public double inunpledgepercentage { get; set; }
 
         [DataMember]
-        public string inunpledgerateperentry { get; set; }
+        public double inunpledgerateperentry { get; set; }
 
         [DataMember]
-        public string inwriteoffamount { get; set; }
+        public double inwriteoffamount { get; set; }
     }
 }

@@ -5,7 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class ZonalMasterSC
+    public class ZonalMasterSC : IDisposable
     {
         [DataMember]
         public string CADDRESS1 { get; set; }
@@ -24,5 +24,10 @@ namespace Model
 
         [DataMember]
         public string CZONAME { get; set; }
+
+        /// <summary>Holds no resources; the callers dispose it when they are done with it.</summary>
+        public void Dispose()
+        {
+        }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string tcselection { get; set; }
 
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
         public string DateSetting { get; set; }
@@ -26,40 +26,40 @@ namespace Model
         public string tcexchange { get; set; }
 
         [DataMember]
-        public string tcchkCrBalInt { get; set; }
+        public bool tcchkCrBalInt { get; set; }
 
         [DataMember]
-        public string tcchkSetoffBal { get; set; }
+        public bool tcchkSetoffBal { get; set; }
 
         [DataMember]
-        public string lcBankNEFT { get; set; }
+        public List<DefaultBankDetails> lcBankNEFT { get; set; }
 
         [DataMember]
-        public string TCFIRMNO { get; set; }
+        public List<GetFirmMaster> TCFIRMNO { get; set; }
 
         [DataMember]
-        public string lcBank { get; set; }
+        public List<DefaultBankDetails> lcBank { get; set; }
 
         [DataMember]
-        public string tcgrdexchange { get; set; }
+        public MarginParameterLimits tcgrdexchange { get; set; }
 
         [DataMember]
         public string tcseries1 { get; set; }
 
         [DataMember]
-        public string TCCLBAL { get; set; }
+        public bool TCCLBAL { get; set; }
 
         [DataMember]
-        public string TCDISLEDBAL { get; set; }
+        public bool TCDISLEDBAL { get; set; }
 
         [DataMember]
-        public string TCEXCLSPANTIMES { get; set; }
+        public bool TCEXCLSPANTIMES { get; set; }
 
         [DataMember]
-        public string TCHIGHVALFIRST { get; set; }
+        public bool TCHIGHVALFIRST { get; set; }
 
         [DataMember]
-        public string chkEntireBank { get; set; }
+        public bool chkEntireBank { get; set; }
 
         [DataMember]
         public string tcChngIntAbove { get; set; }
@@ -68,25 +68,25 @@ namespace Model
         public string tcNarration { get; set; }
 
         [DataMember]
-        public string tcccboFirm { get; set; }
+        public List<GetFirmMaster> tcccboFirm { get; set; }
 
         [DataMember]
-        public string tcchkEntireCompanies { get; set; }
+        public bool tcchkEntireCompanies { get; set; }
 
         [DataMember]
-        public string tcchkEntireExchange { get; set; }
+        public bool tcchkEntireExchange { get; set; }
 
         [DataMember]
-        public string tcchkExclFO { get; set; }
+        public bool tcchkExclFO { get; set; }
 
         [DataMember]
-        public string tcchkSetOffCash { get; set; }
+        public bool tcchkSetOffCash { get; set; }
 
         [DataMember]
         public string ccboOutputFormat { get; set; }
 
         [DataMember]
-        public string ntxtIntAbove { get; set; }
+        public double ntxtIntAbove { get; set; }
 
         [DataMember]
         public string tcAgeingLimit { get; set; }
@@ -215,70 +215,70 @@ namespace Model
         public string tctavailablemargin { get; set; }
 
         [DataMember]
-        public string AUTOHOLDSHAREINBEN { get; set; }
+        public bool AUTOHOLDSHAREINBEN { get; set; }
 
         [DataMember]
-        public string TCADDPURCHASEHAIRCUT { get; set; }
+        public bool TCADDPURCHASEHAIRCUT { get; set; }
 
         [DataMember]
-        public string TCBENSELECTION { get; set; }
+        public List<GetBenMaster> TCBENSELECTION { get; set; }
 
         [DataMember]
-        public string TCBRANCHHOLDSELC { get; set; }
+        public List<GetBranchMaster> TCBRANCHHOLDSELC { get; set; }
 
         [DataMember]
-        public string TCIGMUTUAL { get; set; }
+        public bool TCIGMUTUAL { get; set; }
 
         [DataMember]
-        public string TCIGNSQOFF { get; set; }
+        public bool TCIGNSQOFF { get; set; }
 
         [DataMember]
-        public string TCIGPURSALE { get; set; }
+        public bool TCIGPURSALE { get; set; }
 
         [DataMember]
-        public string TCIGSTKVALFAC { get; set; }
+        public bool TCIGSTKVALFAC { get; set; }
 
         [DataMember]
-        public string TCIMPDIRECT { get; set; }
+        public bool TCIMPDIRECT { get; set; }
 
         [DataMember]
-        public string TCINCLCOLL { get; set; }
+        public bool TCINCLCOLL { get; set; }
 
         [DataMember]
-        public string TCINCLFOBAL { get; set; }
+        public bool TCINCLFOBAL { get; set; }
 
         [DataMember]
-        public string TCINCLMARBAL { get; set; }
+        public bool TCINCLMARBAL { get; set; }
 
         [DataMember]
-        public string TCINSPANMRG { get; set; }
+        public bool TCINSPANMRG { get; set; }
 
         [DataMember]
-        public string TCISIN { get; set; }
+        public bool TCISIN { get; set; }
 
         [DataMember]
-        public string TCPOAEFFBAL { get; set; }
+        public bool TCPOAEFFBAL { get; set; }
 
         [DataMember]
-        public string TCPROCREQQTY { get; set; }
+        public bool TCPROCREQQTY { get; set; }
 
         [DataMember]
-        public string TCPRODFORMULA { get; set; }
+        public bool TCPRODFORMULA { get; set; }
 
         [DataMember]
-        public string TCSTKHOLDDRFIN { get; set; }
+        public bool TCSTKHOLDDRFIN { get; set; }
 
         [DataMember]
-        public string TCTRNMODECLR { get; set; }
+        public bool TCTRNMODECLR { get; set; }
 
         [DataMember]
-        public string chkAccruedInterest { get; set; }
+        public bool chkAccruedInterest { get; set; }
 
         [DataMember]
         public string tcDeliveryOrderAllow { get; set; }
 
         [DataMember]
-        public string tcbrdetails { get; set; }
+        public List<BranchHoldDetails> tcbrdetails { get; set; }
 
         [DataMember]
         public string tcfirm { get; set; }
@@ -290,52 +290,52 @@ namespace Model
         public string tcproduct { get; set; }
 
         [DataMember]
-        public string tcsettelementex1 { get; set; }
+        public List<getSettlementMaster> tcsettelementex1 { get; set; }
 
         [DataMember]
-        public string tcsettelementex2 { get; set; }
+        public List<getSettlementMaster> tcsettelementex2 { get; set; }
 
         [DataMember]
-        public string tcstate { get; set; }
+        public List<StateSC> tcstate { get; set; }
 
         [DataMember]
-        public string tntxtFinPer { get; set; }
+        public double tntxtFinPer { get; set; }
 
         [DataMember]
-        public string tntxtHairCut { get; set; }
+        public double tntxtHairCut { get; set; }
 
         [DataMember]
-        public string tntxtIgAmt { get; set; }
+        public double tntxtIgAmt { get; set; }
 
         [DataMember]
-        public string tntxtIgPOAAmt { get; set; }
+        public double tntxtIgPOAAmt { get; set; }
 
         [DataMember]
-        public string tntxtOSSalePer { get; set; }
+        public double tntxtOSSalePer { get; set; }
 
         [DataMember]
-        public string tntxtSpanPer { get; set; }
+        public double tntxtSpanPer { get; set; }
 
         [DataMember]
-        public string CreditInterest { get; set; }
+        public int CreditInterest { get; set; }
 
         [DataMember]
-        public string Delaypaycharges { get; set; }
+        public int Delaypaycharges { get; set; }
 
         [DataMember]
-        public string ExcludefO { get; set; }
+        public int ExcludefO { get; set; }
 
         [DataMember]
-        public string IncludeMargin { get; set; }
+        public int IncludeMargin { get; set; }
 
         [DataMember]
-        public string SetOffBalance { get; set; }
+        public int SetOffBalance { get; set; }
 
         [DataMember]
         public string TCREASONFORTRANS { get; set; }
 
         [DataMember]
-        public string TCZOOMDRFORMULA { get; set; }
+        public bool TCZOOMDRFORMULA { get; set; }
 
         [DataMember]
         public string ccboNamingConvention { get; set; }
@@ -344,34 +344,34 @@ namespace Model
         public string ctxtBankName { get; set; }
 
         [DataMember]
-        public string ctxtChequeDD { get; set; }
+        public long ctxtChequeDD { get; set; }
 
         [DataMember]
-        public string nPartialsqoff { get; set; }
+        public bool nPartialsqoff { get; set; }
 
         [DataMember]
-        public string ntxtAddlMargin { get; set; }
+        public int ntxtAddlMargin { get; set; }
 
         [DataMember]
-        public string ntxtMaxRetAmt { get; set; }
+        public double ntxtMaxRetAmt { get; set; }
 
         [DataMember]
-        public string spnBDRCode { get; set; }
+        public int spnBDRCode { get; set; }
 
         [DataMember]
-        public string spnClTypeforComp { get; set; }
+        public int spnClTypeforComp { get; set; }
 
         [DataMember]
-        public string spnClientCategory { get; set; }
+        public int spnClientCategory { get; set; }
 
         [DataMember]
-        public string spnProdTypeforComp { get; set; }
+        public int spnProdTypeforComp { get; set; }
 
         [DataMember]
-        public string spnStockTime { get; set; }
+        public double spnStockTime { get; set; }
 
         [DataMember]
-        public string spnTotDays { get; set; }
+        public int spnTotDays { get; set; }
 
         [DataMember]
         public string tcBatNo { get; set; }
@@ -380,7 +380,7 @@ namespace Model
         public string tcCashBank { get; set; }
 
         [DataMember]
-        public string tcCloseout { get; set; }
+        public double tcCloseout { get; set; }
 
         [DataMember]
         public string tcCrSaleHairCut { get; set; }
@@ -395,52 +395,52 @@ namespace Model
         public string tcPenPercent1 { get; set; }
 
         [DataMember]
-        public string tcVoucherNo { get; set; }
+        public int tcVoucherNo { get; set; }
 
         [DataMember]
-        public string tcchkEntireBank { get; set; }
+        public List<BankDetails> tcchkEntireBank { get; set; }
 
         [DataMember]
-        public string tchkEntireAc { get; set; }
+        public bool tchkEntireAc { get; set; }
 
         [DataMember]
-        public string tchkPageSkip { get; set; }
+        public bool tchkPageSkip { get; set; }
 
         [DataMember]
         public string tcstatus { get; set; }
 
         [DataMember]
-        public string tnHairCut { get; set; }
+        public int tnHairCut { get; set; }
 
         [DataMember]
-        public string tnShortAcc { get; set; }
+        public bool tnShortAcc { get; set; }
 
         [DataMember]
-        public string tnStkHoldLedDr { get; set; }
+        public double tnStkHoldLedDr { get; set; }
 
         [DataMember]
         public string tnage { get; set; }
 
         [DataMember]
-        public string tnignoreamt { get; set; }
+        public int tnignoreamt { get; set; }
 
         [DataMember]
-        public string tntCashBankBalance { get; set; }
+        public double tntCashBankBalance { get; set; }
 
         [DataMember]
-        public string tntxtHaircut { get; set; }
+        public double tntxtHaircut { get; set; }
 
         [DataMember]
-        public string tntxtOssalesper { get; set; }
+        public double tntxtOssalesper { get; set; }
 
         [DataMember]
-        public string tntxtProfitpercentage { get; set; }
+        public double tntxtProfitpercentage { get; set; }
 
         [DataMember]
-        public string tntxtSchemePer { get; set; }
+        public int tntxtSchemePer { get; set; }
 
         [DataMember]
-        public string tntxtlosspercentage { get; set; }
+        public double tntxtlosspercentage { get; set; }
 
         [DataMember]
         public string tcDocument { get; set; }
@@ -452,7 +452,7 @@ namespace Model
         public string tctxtSpecialMessage { get; set; }
 
         [DataMember]
-        public string tnchkExclFO { get; set; }
+        public bool tnchkExclFO { get; set; }
 
         [DataMember]
         public string tntxtBatchNo { get; set; }

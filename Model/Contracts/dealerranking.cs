@@ -74,33 +74,33 @@ namespace Model
         public string tcseriestag { get; set; }
 
         [DataMember]
-        public string tdEnddt { get; set; }
+        public DateTime tdEnddt { get; set; }
 
         [DataMember]
-        public string tdJournaldate { get; set; }
+        public DateTime tdJournaldate { get; set; }
 
         [DataMember]
-        public string tdStartdt { get; set; }
+        public DateTime tdStartdt { get; set; }
 
         [DataMember]
-        public string tnEntireBooktype { get; set; }
+        public int tnEntireBooktype { get; set; }
 
         [DataMember]
-        public string tnEntireExchange { get; set; }
+        public int tnEntireExchange { get; set; }
 
         [DataMember]
-        public string tnEntireZone { get; set; }
+        public int tnEntireZone { get; set; }
 
         [DataMember]
-        public string tnEntirebranch { get; set; }
+        public int tnEntirebranch { get; set; }
 
         [DataMember]
-        public string tnEntirefirm { get; set; }
+        public int tnEntirefirm { get; set; }
 
         [DataMember]
-        public string tnEntireregion { get; set; }
+        public int tnEntireregion { get; set; }
 
         [DataMember]
-        public string tnSpecialvallan { get; set; }
+        public int tnSpecialvallan { get; set; }
     }
 }

@@ -7,9 +7,13 @@ namespace Model
     [DataContract]
     public enum enmOptionNames
     {
-        [EnumMember] NRICREDITFUNDS,
-        [EnumMember] NRIEXCESSFUND,
-        [EnumMember] QFICREDITDETAILS,
-        [EnumMember] QFIEXCESSFUND
+        [EnumMember]
+        NRICREDITFUNDS,
+        [EnumMember]
+        NRIEXCESSFUND,
+        [EnumMember]
+        QFICREDITDETAILS,
+        [EnumMember]
+        QFIEXCESSFUND
     }
 }

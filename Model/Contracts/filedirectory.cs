@@ -50,7 +50,7 @@ namespace Model
         public string NALLOWUSERTOSAVE { get; set; }
 
         [DataMember]
-        public string callowclient { get; set; }
+        public int callowclient { get; set; }
 
         [DataMember]
         public string tcoperator { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string MainLevelGroupType { get; set; }
 
         [DataMember]
-        public string lnLevelno { get; set; }
+        public int lnLevelno { get; set; }
 
         [DataMember]
         public string ActGroupName { get; set; }
@@ -23,7 +23,7 @@ namespace Model
         public string SecondLevelGroupType { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
         public string code { get; set; }

@@ -8,13 +8,13 @@ namespace Model
     public class getBSETransDtls
     {
         [DataMember]
-        public string NCHARGEINRS { get; set; }
+        public double NCHARGEINRS { get; set; }
 
         [DataMember]
-        public string NENDTRADES { get; set; }
+        public double NENDTRADES { get; set; }
 
         [DataMember]
-        public string NSTARTTRADES { get; set; }
+        public double NSTARTTRADES { get; set; }
 
         [DataMember]
         public string CEXCHANGECODE { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string Fibsacct { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
         public string Address2 { get; set; }
@@ -47,7 +47,7 @@ namespace Model
         public string NMAPPING { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string PaymentMode { get; set; }

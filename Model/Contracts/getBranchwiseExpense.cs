@@ -11,6 +11,6 @@ namespace Model
         public string ACCTNAME { get; set; }
 
         [DataMember]
-        public string NTOTEXP { get; set; }
+        public double NTOTEXP { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string ISINCODE { get; set; }
 
         [DataMember]
-        public string NSELECT { get; set; }
+        public int NSELECT { get; set; }
 
         [DataMember]
         public string CINSTTEMPLATECODE { get; set; }
@@ -23,43 +23,43 @@ namespace Model
         public string SubType { get; set; }
 
         [DataMember]
-        public string DeliveryPercent { get; set; }
+        public double DeliveryPercent { get; set; }
 
         [DataMember]
-        public string FRESHPOSITIONINBUYALLOWED { get; set; }
+        public double FRESHPOSITIONINBUYALLOWED { get; set; }
 
         [DataMember]
-        public string FRESHPOSITIONINSELLALLOWED { get; set; }
+        public double FRESHPOSITIONINSELLALLOWED { get; set; }
 
         [DataMember]
-        public string MAXORDERQTY { get; set; }
+        public double MAXORDERQTY { get; set; }
 
         [DataMember]
-        public string MAXORDERVALUE { get; set; }
+        public double MAXORDERVALUE { get; set; }
 
         [DataMember]
-        public string MarginPercent { get; set; }
+        public double MarginPercent { get; set; }
 
         [DataMember]
-        public string OSOALLOWED { get; set; }
+        public double OSOALLOWED { get; set; }
 
         [DataMember]
-        public string OSOALLOWEDFORDBP { get; set; }
+        public double OSOALLOWEDFORDBP { get; set; }
 
         [DataMember]
-        public string OSOALLOWEDFORDSP { get; set; }
+        public double OSOALLOWEDFORDSP { get; set; }
 
         [DataMember]
-        public string OSOALLOWEDFORMBP { get; set; }
+        public double OSOALLOWEDFORMBP { get; set; }
 
         [DataMember]
-        public string OSOALLOWEDFORMSP { get; set; }
+        public double OSOALLOWEDFORMSP { get; set; }
 
         [DataMember]
-        public string QTYLIMIT { get; set; }
+        public double QTYLIMIT { get; set; }
 
         [DataMember]
-        public string VALUELIMIT { get; set; }
+        public double VALUELIMIT { get; set; }
 
         [DataMember]
         public string CINSTRUMENTNAME { get; set; }
@@ -71,12 +71,12 @@ namespace Model
         public string CTYPE { get; set; }
 
         [DataMember]
-        public string NNROWNO { get; set; }
+        public int? NNROWNO { get; set; }
 
         [DataMember]
         public string SCRIPNAME { get; set; }
 
         [DataMember]
-        public string isSelected { get; set; }
+        public bool isSelected { get; set; }
     }
 }

@@ -17,10 +17,10 @@ namespace Model
         public string BRCODE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
-        public string RECORDNUMBER { get; set; }
+        public int RECORDNUMBER { get; set; }
 
         [DataMember]
         public string FAMILY { get; set; }
@@ -62,7 +62,7 @@ namespace Model
         public string CTERMCODE { get; set; }
 
         [DataMember]
-        public string nPurchaseRate { get; set; }
+        public double nPurchaseRate { get; set; }
 
         [DataMember]
         public string CSEGMENT { get; set; }
@@ -83,7 +83,7 @@ namespace Model
         public string cOnlyLedgerBalance { get; set; }
 
         [DataMember]
-        public string nCutOffRate { get; set; }
+        public double nCutOffRate { get; set; }
 
         [DataMember]
         public string CINTERNALCODE { get; set; }
@@ -104,21 +104,21 @@ namespace Model
         public string FICLOSINGBALANCE { get; set; }
 
         [DataMember]
-        public string NCOUNTER { get; set; }
+        public int NCOUNTER { get; set; }
 
         [DataMember]
         public string OWNACNAME { get; set; }
 
         [DataMember]
-        public string SRNO { get; set; }
+        public int SRNO { get; set; }
 
         [DataMember]
         public string State { get; set; }
 
         [DataMember]
-        public string StockExchange { get; set; }
+        public bool StockExchange { get; set; }
 
         [DataMember]
-        public string nBlockPercentage { get; set; }
+        public double nBlockPercentage { get; set; }
     }
 }

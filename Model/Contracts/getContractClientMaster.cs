@@ -116,7 +116,7 @@ namespace Model
         public string MailCount { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string PDFForEmail { get; set; }

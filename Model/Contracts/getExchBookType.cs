@@ -8,7 +8,7 @@ namespace Model
     public class getExchBookType
     {
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string EXCHCODE { get; set; }

@@ -35,7 +35,7 @@ namespace Model
         public string DEMATBOOKTYPE { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string BOOKTYPEBROK { get; set; }

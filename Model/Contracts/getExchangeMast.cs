@@ -29,19 +29,19 @@ namespace Model
         public string EXCHANGE { get; set; }
 
         [DataMember]
-        public string NFTAPIEXCHANGECODE { get; set; }
+        public double NFTAPIEXCHANGECODE { get; set; }
 
         [DataMember]
-        public string NFTEXCHANGECODE { get; set; }
+        public double NFTEXCHANGECODE { get; set; }
 
         [DataMember]
-        public string NMARGINPREFERENCE { get; set; }
+        public double NMARGINPREFERENCE { get; set; }
 
         [DataMember]
-        public string NPREFERENCE { get; set; }
+        public double NPREFERENCE { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
         public string cfuturesclearingcode { get; set; }

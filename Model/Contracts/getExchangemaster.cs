@@ -17,7 +17,7 @@ namespace Model
         public string CSEGMENTPERMITTED { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string SEBINO { get; set; }
@@ -57,5 +57,32 @@ namespace Model
 
         [DataMember]
         public string _nexchcode { get; set; }
+
+        [DataMember]
+        public string COOWNCODE { get; set; }
+
+        [DataMember]
+        public string CORDERBY { get; set; }
+
+        [DataMember]
+        public string CSCRIPCODE { get; set; }
+
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
+
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public int NDIRECTCDSLNSDL { get; set; }
+
+        [DataMember]
+        public int NENTIRESERIES { get; set; }
+
+        [DataMember]
+        public string NNSDLEDPM { get; set; }
+
+        [DataMember]
+        public int NREASONCODE { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class getFIIXLSClientDetail
     {
         [DataMember]
-        public string TOSEND { get; set; }
+        public bool TOSEND { get; set; }
 
         [DataMember]
         public string CLIENTCODE { get; set; }

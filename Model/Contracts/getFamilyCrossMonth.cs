@@ -1032,5 +1032,11 @@ namespace Model
 
         [DataMember]
         public string NZONALCLIENTS { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string RowId { get; set; }
     }
 }

@@ -32,7 +32,7 @@ namespace Model
         public string CurDealercode { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string CRealFamilycode { get; set; }
@@ -188,6 +188,6 @@ namespace Model
         public string PartnersUid { get; set; }
 
         [DataMember]
-        public string NoofDirectors { get; set; }
+        public int NoofDirectors { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class getHolidayMaster
     {
         [DataMember]
-        public string HolidayDate { get; set; }
+        public DateTime HolidayDate { get; set; }
 
         [DataMember]
         public string NROWNUMBER { get; set; }

@@ -20,9 +20,9 @@ namespace Model
         public string COMMONINSTRUMENTID { get; set; }
 
         [DataMember]
-        public string NNROWNO { get; set; }
+        public int NNROWNO { get; set; }
 
         [DataMember]
-        public string isUpdate { get; set; }
+        public bool isUpdate { get; set; }
     }
 }

@@ -5,7 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class getNarrationmaster
+    public class getNarrationmaster : IDisposable
     {
         [DataMember]
         public string NARRATION1 { get; set; }
@@ -24,5 +24,10 @@ namespace Model
 
         [DataMember]
         public string PURPOSE { get; set; }
+
+        /// <summary>Holds no resources; the callers dispose it when they are done with it.</summary>
+        public void Dispose()
+        {
+        }
     }
 }

@@ -8,13 +8,13 @@ namespace Model
     public class getOTRExchangeSC
     {
         [DataMember]
-        public string NOURQUANTITY { get; set; }
+        public decimal NOURQUANTITY { get; set; }
 
         [DataMember]
-        public string NEXCHVALUE { get; set; }
+        public double NEXCHVALUE { get; set; }
 
         [DataMember]
-        public string NSTATE { get; set; }
+        public int NSTATE { get; set; }
 
         [DataMember]
         public string CBUYSELL { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string CSYMBOL { get; set; }
 
         [DataMember]
-        public string NMINUSVALUE { get; set; }
+        public double NMINUSVALUE { get; set; }
 
         [DataMember]
         public string NCONTRACT { get; set; }
@@ -35,7 +35,7 @@ namespace Model
         public string CRECTYPE { get; set; }
 
         [DataMember]
-        public string NSETTLE { get; set; }
+        public int NSETTLE { get; set; }
 
         [DataMember]
         public string CCUSTCODE { get; set; }
@@ -44,6 +44,6 @@ namespace Model
         public string CST { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public double NQUANTITY { get; set; }
     }
 }

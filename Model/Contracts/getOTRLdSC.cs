@@ -8,7 +8,7 @@ namespace Model
     public class getOTRLdSC
     {
         [DataMember]
-        public string NSTATE { get; set; }
+        public int NSTATE { get; set; }
 
         [DataMember]
         public string CBUYSELL { get; set; }
@@ -23,10 +23,10 @@ namespace Model
         public string NCONTRACT { get; set; }
 
         [DataMember]
-        public string NTOTALVLAUE { get; set; }
+        public double NTOTALVLAUE { get; set; }
 
         [DataMember]
-        public string NSETTLE { get; set; }
+        public int NSETTLE { get; set; }
 
         [DataMember]
         public string CCUSTCODE { get; set; }
@@ -41,6 +41,6 @@ namespace Model
         public string CST { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public double NQUANTITY { get; set; }
     }
 }

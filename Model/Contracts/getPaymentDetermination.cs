@@ -23,7 +23,7 @@ namespace Model
         public string ToBranch { get; set; }
 
         [DataMember]
-        public string ValidityDate { get; set; }
+        public DateTime ValidityDate { get; set; }
 
         [DataMember]
         public string BankName { get; set; }

@@ -38,7 +38,7 @@ namespace Model
         public string NROWNUMBER { get; set; }
 
         [DataMember]
-        public string ReadOnly { get; set; }
+        public bool ReadOnly { get; set; }
 
         [DataMember]
         public string cMaskedproofdoc { get; set; }
@@ -95,7 +95,7 @@ namespace Model
         public string CUNIENROLID { get; set; }
 
         [DataMember]
-        public string NPINCODE { get; set; }
+        public int NPINCODE { get; set; }
 
         [DataMember]
         public string crelid { get; set; }

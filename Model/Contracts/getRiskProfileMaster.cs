@@ -8,6 +8,6 @@ namespace Model
     public class getRiskProfileMaster
     {
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
     }
 }

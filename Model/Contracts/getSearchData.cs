@@ -23,6 +23,6 @@ namespace Model
         public string CTERMINALID { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string SERIESCODE { get; set; }
 
         [DataMember]
-        public string SERIESDATE { get; set; }
+        public DateTime? SERIESDATE { get; set; }
 
         [DataMember]
         public string SERIESTYPE { get; set; }

@@ -11,13 +11,13 @@ namespace Model
         public string GROUPCODE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public string VALLAN { get; set; }
+        public double VALLAN { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }
@@ -26,13 +26,13 @@ namespace Model
         public string GROUPNAME { get; set; }
 
         [DataMember]
-        public string OP_DATE { get; set; }
+        public DateTime OP_DATE { get; set; }
 
         [DataMember]
         public string SEGMENTPERMITTED { get; set; }
 
         [DataMember]
-        public string PAYOUT_DATE_S { get; set; }
+        public DateTime? PAYOUT_DATE_S { get; set; }
 
         [DataMember]
         public string REDMFILE { get; set; }
@@ -47,7 +47,7 @@ namespace Model
         public string WAPOPERATION { get; set; }
 
         [DataMember]
-        public string CL_DATE { get; set; }
+        public DateTime CL_DATE { get; set; }
 
         [DataMember]
         public string EXCHGRPValSelectedDetails { get; set; }
@@ -59,7 +59,7 @@ namespace Model
         public string ClearingBooktypecode { get; set; }
 
         [DataMember]
-        public string PAYIN_DATE_F { get; set; }
+        public DateTime PAYIN_DATE_F { get; set; }
 
         [DataMember]
         public string SERIES { get; set; }
@@ -80,7 +80,7 @@ namespace Model
         public string LONG { get; set; }
 
         [DataMember]
-        public string NSEGMENT { get; set; }
+        public int NSEGMENT { get; set; }
 
         [DataMember]
         public string PAYIN_DATE_S { get; set; }

@@ -17,9 +17,9 @@ namespace Model
         public string CCLIENTNAME { get; set; }
 
         [DataMember]
-        public string NCAMOUNT { get; set; }
+        public int NCAMOUNT { get; set; }
 
         [DataMember]
-        public string NDAMOUNT { get; set; }
+        public decimal NDAMOUNT { get; set; }
     }
 }

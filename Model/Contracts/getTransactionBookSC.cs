@@ -23,10 +23,10 @@ namespace Model
         public string CSELLERCLIENTNAME { get; set; }
 
         [DataMember]
-        public string NBUYINDICATOR { get; set; }
+        public int NBUYINDICATOR { get; set; }
 
         [DataMember]
-        public string NSELLINDICATOR { get; set; }
+        public int NSELLINDICATOR { get; set; }
 
         [DataMember]
         public string CSCRIPNAME { get; set; }

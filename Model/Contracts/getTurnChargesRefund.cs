@@ -50,16 +50,16 @@ namespace Model
         public string tcservicetaxaccount { get; set; }
 
         [DataMember]
-        public string tdJournaldate { get; set; }
+        public DateTime tdJournaldate { get; set; }
 
         [DataMember]
-        public string tdStartdate { get; set; }
+        public DateTime tdStartdate { get; set; }
 
         [DataMember]
-        public string tnServiceTax { get; set; }
+        public double tnServiceTax { get; set; }
 
         [DataMember]
-        public string tnSpecialvallan { get; set; }
+        public int tnSpecialvallan { get; set; }
 
         [DataMember]
         public string tcCgstchargecode { get; set; }
@@ -83,37 +83,37 @@ namespace Model
         public string tcUgstchargecode { get; set; }
 
         [DataMember]
-        public string tdEnddate { get; set; }
+        public DateTime tdEnddate { get; set; }
 
         [DataMember]
-        public string tnChargeamount { get; set; }
+        public double tnChargeamount { get; set; }
 
         [DataMember]
-        public string tnDatasessionid { get; set; }
+        public int tnDatasessionid { get; set; }
 
         [DataMember]
-        public string tnRefundamount { get; set; }
+        public double tnRefundamount { get; set; }
 
         [DataMember]
         public string tccompressfile { get; set; }
 
         [DataMember]
-        public string tnUsemastersetting { get; set; }
+        public int tnUsemastersetting { get; set; }
 
         [DataMember]
         public string tcButtonClick { get; set; }
 
         [DataMember]
-        public string tdFindate { get; set; }
+        public DateTime tdFindate { get; set; }
 
         [DataMember]
-        public string tnAngleSelection { get; set; }
+        public int tnAngleSelection { get; set; }
 
         [DataMember]
-        public string tnSeperateentry { get; set; }
+        public int tnSeperateentry { get; set; }
 
         [DataMember]
-        public string tnUseChqbouncenarration { get; set; }
+        public int tnUseChqbouncenarration { get; set; }
 
         [DataMember]
         public string tcBookType { get; set; }
@@ -131,15 +131,15 @@ namespace Model
         public string tcclientcode { get; set; }
 
         [DataMember]
-        public string tdJvDate { get; set; }
+        public DateTime tdJvDate { get; set; }
 
         [DataMember]
-        public string tnAcrosssegment { get; set; }
+        public int tnAcrosssegment { get; set; }
 
         [DataMember]
         public string tnProductCode { get; set; }
 
         [DataMember]
-        public string tnignoreseperatescrip { get; set; }
+        public int tnignoreseperatescrip { get; set; }
     }
 }

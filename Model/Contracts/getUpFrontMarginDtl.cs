@@ -7,5 +7,7 @@ namespace Model
     [DataContract]
     public class getUpFrontMarginDtl
     {
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
     }
 }

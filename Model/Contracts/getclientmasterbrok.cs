@@ -8,7 +8,7 @@ namespace Model
     public class getclientmasterbrok
     {
         [DataMember]
-        public string Rowid { get; set; }
+        public int Rowid { get; set; }
 
         [DataMember]
         public string EXCHBROKII { get; set; }
@@ -59,19 +59,19 @@ namespace Model
         public string PRODCDJOBBROK { get; set; }
 
         [DataMember]
-        public string VALIDUPBROKII { get; set; }
+        public DateTime? VALIDUPBROKII { get; set; }
 
         [DataMember]
-        public string VALIDUPCARRYBROK { get; set; }
+        public DateTime? VALIDUPCARRYBROK { get; set; }
 
         [DataMember]
-        public string VALIDUPDELBROK { get; set; }
+        public DateTime? VALIDUPDELBROK { get; set; }
 
         [DataMember]
-        public string VALIDUPJOBBROK { get; set; }
+        public DateTime? VALIDUPJOBBROK { get; set; }
 
         [DataMember]
-        public string VALIDUPTURNBROK { get; set; }
+        public DateTime? VALIDUPTURNBROK { get; set; }
 
         [DataMember]
         public string BOOKCARRYBROK { get; set; }
@@ -140,7 +140,7 @@ namespace Model
         public string DAYSCARRYBROK { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
         public string PRODDESCJOBBROK { get; set; }

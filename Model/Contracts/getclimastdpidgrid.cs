@@ -50,7 +50,7 @@ namespace Model
         public string CYN { get; set; }
 
         [DataMember]
-        public string NDefault { get; set; }
+        public bool NDefault { get; set; }
 
         [DataMember]
         public string DELFLAG { get; set; }

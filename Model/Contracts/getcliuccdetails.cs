@@ -7,5 +7,7 @@ namespace Model
     [DataContract]
     public class getcliuccdetails
     {
+        [DataMember]
+        public int? NROWNUMBER { get; set; }
     }
 }

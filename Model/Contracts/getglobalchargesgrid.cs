@@ -32,7 +32,7 @@ namespace Model
         public string NPER { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string CCHARGECODE { get; set; }

@@ -11,6 +11,6 @@ namespace Model
         public string SCRIPCODE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public int NSelect { get; set; }
     }
 }

@@ -8,10 +8,10 @@ namespace Model
     public class livestatic
     {
         [DataMember]
-        public string NCASHINCDEC { get; set; }
+        public int NCASHINCDEC { get; set; }
 
         [DataMember]
-        public string NFOINCDEC { get; set; }
+        public int NFOINCDEC { get; set; }
 
         [DataMember]
         public string CLASTCASHUPDATETIME { get; set; }

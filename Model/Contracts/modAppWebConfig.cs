@@ -20,6 +20,6 @@ namespace Model.SystemSupport
         public string cAction { get; set; }
 
         [DataMember]
-        public string nSoftwareType { get; set; }
+        public int nSoftwareType { get; set; }
     }
 }

@@ -29,9 +29,9 @@ namespace Model
         public string CSECBENDPID { get; set; }
 
         [DataMember]
-        public string NUSEFIRSTBENACCOUNT { get; set; }
+        public int NUSEFIRSTBENACCOUNT { get; set; }
 
         [DataMember]
-        public string NUSESECBENACCOUNT { get; set; }
+        public int NUSESECBENACCOUNT { get; set; }
     }
 }

@@ -23,7 +23,7 @@ namespace Model
         public string cClientname { get; set; }
 
         [DataMember]
-        public string napprovedby { get; set; }
+        public int napprovedby { get; set; }
 
         [DataMember]
         public string BookType { get; set; }
@@ -38,16 +38,16 @@ namespace Model
         public string cRemark { get; set; }
 
         [DataMember]
-        public string dCutOffDt { get; set; }
+        public DateTime dCutOffDt { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string cBrokDesc { get; set; }
 
         [DataMember]
-        public string nrecordidentifier { get; set; }
+        public int nrecordidentifier { get; set; }
 
         [DataMember]
         public string dDate { get; set; }

@@ -8,25 +8,25 @@ namespace Model
     public class modBrokerageVariation
     {
         [DataMember]
-        public string nentirestate { get; set; }
+        public int nentirestate { get; set; }
 
         [DataMember]
-        public string nentrBranch { get; set; }
+        public int nentrBranch { get; set; }
 
         [DataMember]
-        public string nentrFamily { get; set; }
+        public int nentrFamily { get; set; }
 
         [DataMember]
-        public string nentrRegion { get; set; }
+        public int nentrRegion { get; set; }
 
         [DataMember]
-        public string nentrSubFamily { get; set; }
+        public int nentrSubFamily { get; set; }
 
         [DataMember]
-        public string nentrZone { get; set; }
+        public int nentrZone { get; set; }
 
         [DataMember]
-        public string nentireproducts { get; set; }
+        public int nentireproducts { get; set; }
 
         [DataMember]
         public string BrokCategry { get; set; }
@@ -56,6 +56,6 @@ namespace Model
         public string cstate { get; set; }
 
         [DataMember]
-        public string dOldExpirydt { get; set; }
+        public DateTime dOldExpirydt { get; set; }
     }
 }

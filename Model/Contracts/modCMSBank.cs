@@ -23,16 +23,16 @@ namespace Model
         public string CREMARK { get; set; }
 
         [DataMember]
-        public string NENDENTRYPRICE { get; set; }
+        public double NENDENTRYPRICE { get; set; }
 
         [DataMember]
-        public string NRETURNPER { get; set; }
+        public double NRETURNPER { get; set; }
 
         [DataMember]
-        public string NSTARTENTRYPRICE { get; set; }
+        public double NSTARTENTRYPRICE { get; set; }
 
         [DataMember]
-        public string NTARGETPRICE { get; set; }
+        public double NTARGETPRICE { get; set; }
 
         [DataMember]
         public string CDOCUMENTPATH { get; set; }
@@ -44,7 +44,7 @@ namespace Model
         public string COPTIONTYPE { get; set; }
 
         [DataMember]
-        public string NSTRIKEPRICE { get; set; }
+        public double NSTRIKEPRICE { get; set; }
 
         [DataMember]
         public string cClientcode { get; set; }
@@ -62,10 +62,10 @@ namespace Model
         public string CDOCUMENTDESCRIPTION { get; set; }
 
         [DataMember]
-        public string DDOCUMENTDT { get; set; }
+        public DateTime DDOCUMENTDT { get; set; }
 
         [DataMember]
-        public string IsImage { get; set; }
+        public bool IsImage { get; set; }
 
         [DataMember]
         public string cClientState { get; set; }
@@ -80,7 +80,7 @@ namespace Model
         public string dPlanEnd { get; set; }
 
         [DataMember]
-        public string nUpfrontBrok { get; set; }
+        public double nUpfrontBrok { get; set; }
 
         [DataMember]
         public string CDOCFOR { get; set; }
@@ -104,7 +104,7 @@ namespace Model
         public string ncmstype { get; set; }
 
         [DataMember]
-        public string BDOCUMENT { get; set; }
+        public byte[] BDOCUMENT { get; set; }
 
         [DataMember]
         public string CFILEEXTENTION { get; set; }

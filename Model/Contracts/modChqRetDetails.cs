@@ -38,19 +38,19 @@ namespace Model
         public string CTHIRDMESSAGE { get; set; }
 
         [DataMember]
-        public string FinalSelected { get; set; }
+        public int FinalSelected { get; set; }
 
         [DataMember]
-        public string NFlagStatus { get; set; }
+        public int NFlagStatus { get; set; }
 
         [DataMember]
-        public string FirstSelected { get; set; }
+        public int FirstSelected { get; set; }
 
         [DataMember]
-        public string SecondSelected { get; set; }
+        public int SecondSelected { get; set; }
 
         [DataMember]
-        public string ThirdSelected { get; set; }
+        public int ThirdSelected { get; set; }
 
         [DataMember]
         public string CMACHINEIP { get; set; }

@@ -8,13 +8,13 @@ namespace Model
     public class modChqRetDetailsparam
     {
         [DataMember]
-        public string FromDate { get; set; }
+        public DateTime FromDate { get; set; }
 
         [DataMember]
-        public string ToDate { get; set; }
+        public DateTime? ToDate { get; set; }
 
         [DataMember]
-        public string CheckedValue { get; set; }
+        public bool CheckedValue { get; set; }
 
         [DataMember]
         public string ChqNo { get; set; }
@@ -23,7 +23,7 @@ namespace Model
         public string ClCode { get; set; }
 
         [DataMember]
-        public string SelecnStatus { get; set; }
+        public int SelecnStatus { get; set; }
 
         [DataMember]
         public string AllFilter { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string UserState { get; set; }
 
         [DataMember]
-        public string tnPreviousyear { get; set; }
+        public int tnPreviousyear { get; set; }
 
         [DataMember]
         public string IndexSlcd { get; set; }

@@ -7,5 +7,7 @@ namespace Model
     [DataContract]
     public class modCountryMaster
     {
+        [DataMember]
+        public string cCountryName { get; set; }
     }
 }

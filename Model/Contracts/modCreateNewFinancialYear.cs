@@ -14,7 +14,7 @@ namespace Model.SystemSupport
         public string CSERVICENAME { get; set; }
 
         [DataMember]
-        public string RESULT { get; set; }
+        public bool RESULT { get; set; }
 
         [DataMember]
         public string CPASSWORD { get; set; }
@@ -23,7 +23,7 @@ namespace Model.SystemSupport
         public string CUSERNAME { get; set; }
 
         [DataMember]
-        public string EXITINGRECROD { get; set; }
+        public bool EXITINGRECROD { get; set; }
 
         [DataMember]
         public string CFAYEAR { get; set; }

@@ -8,16 +8,16 @@ namespace Model
     public class modCstdlTrdPOAReq
     {
         [DataMember]
-        public string nStkpickup { get; set; }
+        public double? nStkpickup { get; set; }
 
         [DataMember]
         public string cClientcode { get; set; }
 
         [DataMember]
-        public string nLedgerBalance { get; set; }
+        public double nLedgerBalance { get; set; }
 
         [DataMember]
-        public string nBidRate { get; set; }
+        public double nBidRate { get; set; }
 
         [DataMember]
         public string cCategory { get; set; }
@@ -26,13 +26,13 @@ namespace Model
         public string cScripcode { get; set; }
 
         [DataMember]
-        public string IsExitingRecord { get; set; }
+        public bool IsExitingRecord { get; set; }
 
         [DataMember]
-        public string nStockValue { get; set; }
+        public double nStockValue { get; set; }
 
         [DataMember]
-        public string nStkavailable { get; set; }
+        public double? nStkavailable { get; set; }
 
         [DataMember]
         public string cScripname { get; set; }
@@ -41,7 +41,7 @@ namespace Model
         public string cStatus { get; set; }
 
         [DataMember]
-        public string RowId { get; set; }
+        public int RowId { get; set; }
 
         [DataMember]
         public string cDpcode { get; set; }
@@ -53,7 +53,7 @@ namespace Model
         public string Exchange { get; set; }
 
         [DataMember]
-        public string IsDeletedRecord { get; set; }
+        public bool IsDeletedRecord { get; set; }
 
         [DataMember]
         public string cBranchcode { get; set; }

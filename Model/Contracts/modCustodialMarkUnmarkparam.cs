@@ -11,7 +11,7 @@ namespace Model
         public string Trasdt { get; set; }
 
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public int tnAngleselection { get; set; }
 
         [DataMember]
         public string ClientCode { get; set; }

@@ -23,9 +23,9 @@ namespace Model
         public string tdDailstarthitdate { get; set; }
 
         [DataMember]
-        public string tnEntiremenu { get; set; }
+        public int tnEntiremenu { get; set; }
 
         [DataMember]
-        public string tnEntireoperator { get; set; }
+        public int tnEntireoperator { get; set; }
     }
 }

@@ -29,6 +29,15 @@ namespace Model
         public string NTRANNUM { get; set; }
 
         [DataMember]
-        public string _SEL { get; set; }
+        public bool _SEL { get; set; }
+
+        [DataMember]
+        public string CCHECKEDBY { get; set; }
+
+        [DataMember]
+        public string CCHECKEDMACKINEIP { get; set; }
+
+        [DataMember]
+        public DateTime DCHECKEDON { get; set; }
     }
 }

@@ -8,19 +8,19 @@ namespace Model
     public class modDematshareInOutEdit
     {
         [DataMember]
-        public string Qty { get; set; }
+        public double? Qty { get; set; }
 
         [DataMember]
-        public string ChkDlvry { get; set; }
+        public bool ChkDlvry { get; set; }
 
         [DataMember]
-        public string FromDate { get; set; }
+        public DateTime? FromDate { get; set; }
 
         [DataMember]
-        public string ToDate { get; set; }
+        public DateTime? ToDate { get; set; }
 
         [DataMember]
-        public string TransDate { get; set; }
+        public DateTime TransDate { get; set; }
 
         [DataMember]
         public string ExchType { get; set; }

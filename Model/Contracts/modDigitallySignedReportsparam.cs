@@ -8,30 +8,30 @@ namespace Model
     public class modDigitallySignedReportsparam
     {
         [DataMember]
-        public string FundDt { get; set; }
+        public DateTime FundDt { get; set; }
 
         [DataMember]
-        public string Marketratedt { get; set; }
+        public DateTime Marketratedt { get; set; }
 
         [DataMember]
-        public string PrvsDt { get; set; }
+        public DateTime PrvsDt { get; set; }
 
         [DataMember]
-        public string SqOffDt { get; set; }
+        public DateTime SqOffDt { get; set; }
 
         [DataMember]
-        public string VarDt { get; set; }
+        public DateTime VarDt { get; set; }
 
         [DataMember]
-        public string tBenToPoolDate { get; set; }
+        public DateTime tBenToPoolDate { get; set; }
 
         [DataMember]
-        public string tBenToPoolendDate { get; set; }
+        public DateTime tBenToPoolendDate { get; set; }
 
         [DataMember]
-        public string tminusTrasdate { get; set; }
+        public DateTime tminusTrasdate { get; set; }
 
         [DataMember]
-        public string tplusreceiptdate { get; set; }
+        public DateTime tplusreceiptdate { get; set; }
     }
 }

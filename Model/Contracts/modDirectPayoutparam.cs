@@ -11,34 +11,34 @@ namespace Model
         public string tcSettlementfilter { get; set; }
 
         [DataMember]
-        public string Trasdt { get; set; }
+        public DateTime? Trasdt { get; set; }
 
         [DataMember]
-        public string SelectedBseEXchItem { get; set; }
+        public getSettlementMaster SelectedBseEXchItem { get; set; }
 
         [DataMember]
         public string tcexSettlementfilter { get; set; }
 
         [DataMember]
-        public string tnIntersettledetails { get; set; }
+        public int tnIntersettledetails { get; set; }
 
         [DataMember]
-        public string Execdt { get; set; }
+        public DateTime? Execdt { get; set; }
 
         [DataMember]
-        public string FromDate { get; set; }
+        public DateTime? FromDate { get; set; }
 
         [DataMember]
-        public string Sharedt { get; set; }
+        public DateTime? Sharedt { get; set; }
 
         [DataMember]
-        public string passDematEntries { get; set; }
+        public int passDematEntries { get; set; }
 
         [DataMember]
-        public string tnIgnorefirmnumber { get; set; }
+        public int tnIgnorefirmnumber { get; set; }
 
         [DataMember]
-        public string ToDate { get; set; }
+        public DateTime? ToDate { get; set; }
 
         [DataMember]
         public string tcCashSettlementfilterExport { get; set; }
@@ -53,34 +53,34 @@ namespace Model
         public string tcPhysicalfilter { get; set; }
 
         [DataMember]
-        public string tnAcrossexchange { get; set; }
+        public int tnAcrossexchange { get; set; }
 
         [DataMember]
-        public string tnClearbalance { get; set; }
+        public int tnClearbalance { get; set; }
 
         [DataMember]
-        public string tnGrosspayout { get; set; }
+        public int tnGrosspayout { get; set; }
 
         [DataMember]
-        public string tnIgnorePartialdelivery { get; set; }
+        public int tnIgnorePartialdelivery { get; set; }
 
         [DataMember]
-        public string tnIncludefobal { get; set; }
+        public int tnIncludefobal { get; set; }
 
         [DataMember]
-        public string tnIncludemargin { get; set; }
+        public int tnIncludemargin { get; set; }
 
         [DataMember]
-        public string tnPoaTransfer { get; set; }
+        public int tnPoaTransfer { get; set; }
 
         [DataMember]
-        public string tnTransfermodeclearance { get; set; }
+        public int tnTransfermodeclearance { get; set; }
 
         [DataMember]
-        public string DrCr { get; set; }
+        public DateTime DrCr { get; set; }
 
         [DataMember]
-        public string Ledger { get; set; }
+        public DateTime Ledger { get; set; }
 
         [DataMember]
         public string tcFirmfilter { get; set; }

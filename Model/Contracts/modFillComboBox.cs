@@ -11,7 +11,7 @@ namespace Model
         public string StringDisplayMember { get; set; }
 
         [DataMember]
-        public string IntValueMember { get; set; }
+        public int IntValueMember { get; set; }
 
         [DataMember]
         public string StringValueMember { get; set; }

@@ -26,34 +26,34 @@ namespace Model
         public string BrokName2 { get; set; }
 
         [DataMember]
-        public string SelectedBseEXchItem { get; set; }
+        public getSettlementMaster SelectedBseEXchItem { get; set; }
 
         [DataMember]
         public string TransType { get; set; }
 
         [DataMember]
-        public string ChkDlvry { get; set; }
+        public bool ChkDlvry { get; set; }
 
         [DataMember]
         public string Code { get; set; }
 
         [DataMember]
-        public string MrktLot { get; set; }
+        public double? MrktLot { get; set; }
 
         [DataMember]
         public string SecondCode { get; set; }
 
         [DataMember]
-        public string Sharedt { get; set; }
+        public DateTime Sharedt { get; set; }
 
         [DataMember]
         public string cmbCheckCritria { get; set; }
 
         [DataMember]
-        public string Qty { get; set; }
+        public double? Qty { get; set; }
 
         [DataMember]
-        public string Qty2 { get; set; }
+        public double? Qty2 { get; set; }
 
         [DataMember]
         public string ThirdCode { get; set; }
@@ -74,10 +74,10 @@ namespace Model
         public string CName3 { get; set; }
 
         [DataMember]
-        public string Qtyallocated { get; set; }
+        public double? Qtyallocated { get; set; }
 
         [DataMember]
-        public string BKDate { get; set; }
+        public DateTime? BKDate { get; set; }
 
         [DataMember]
         public string BnkCd { get; set; }

@@ -8,19 +8,19 @@ namespace Model
     public class modInstruCharges
     {
         [DataMember]
-        public string dEndDate { get; set; }
+        public DateTime dEndDate { get; set; }
 
         [DataMember]
-        public string dStartDate { get; set; }
+        public DateTime dStartDate { get; set; }
 
         [DataMember]
         public string CHARGECODE { get; set; }
 
         [DataMember]
-        public string IsICReadOnly { get; set; }
+        public bool IsICReadOnly { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string cExchcode { get; set; }

@@ -11,10 +11,10 @@ namespace Model
         public string cCashsettlementfilter { get; set; }
 
         [DataMember]
-        public string nDratleastavg { get; set; }
+        public int nDratleastavg { get; set; }
 
         [DataMember]
-        public string nOnMarketRate { get; set; }
+        public int nOnMarketRate { get; set; }
 
         [DataMember]
         public string Trasdt { get; set; }
@@ -23,7 +23,7 @@ namespace Model
         public string cmbCloseout { get; set; }
 
         [DataMember]
-        public string Closeoutdt { get; set; }
+        public DateTime? Closeoutdt { get; set; }
 
         [DataMember]
         public string cInternalfilter { get; set; }

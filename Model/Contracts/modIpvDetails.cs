@@ -8,7 +8,7 @@ namespace Model
     public class modIpvDetails
     {
         [DataMember]
-        public string IsModified { get; set; }
+        public bool IsModified { get; set; }
 
         [DataMember]
         public string cClientCode { get; set; }
@@ -41,30 +41,30 @@ namespace Model
         public string cVideoUrl { get; set; }
 
         [DataMember]
-        public string dCheckerDate { get; set; }
+        public DateTime dCheckerDate { get; set; }
 
         [DataMember]
         public string dDateofReceipt { get; set; }
 
         [DataMember]
-        public string pClientImage { get; set; }
+        public byte[] pClientImage { get; set; }
 
         [DataMember]
-        public string pUploadPanCopy { get; set; }
+        public byte[] pUploadPanCopy { get; set; }
 
         [DataMember]
         public string pUploadPanFileName { get; set; }
 
         [DataMember]
-        public string pUploadProofCopy { get; set; }
+        public byte[] pUploadProofCopy { get; set; }
 
         [DataMember]
         public string pUploadProofFileName { get; set; }
 
         [DataMember]
-        public string pUploadedDoc { get; set; }
+        public byte[] pUploadedDoc { get; set; }
 
         [DataMember]
-        public string pVedioClip { get; set; }
+        public byte[] pVedioClip { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string StringValueMember { get; set; }
 
         [DataMember]
-        public string DocumentByte { get; set; }
+        public byte[] DocumentByte { get; set; }
 
         [DataMember]
         public string StringDisplayMember { get; set; }

@@ -17,10 +17,10 @@ namespace Model
         public string tnEntirebranch { get; set; }
 
         [DataMember]
-        public string tnProductcode { get; set; }
+        public int tnProductcode { get; set; }
 
         [DataMember]
-        public string tnVoucherfilter { get; set; }
+        public int tnVoucherfilter { get; set; }
 
         [DataMember]
         public string tcExchangecode { get; set; }
@@ -29,13 +29,13 @@ namespace Model
         public string tcStartjvnumber { get; set; }
 
         [DataMember]
-        public string tdEnddate { get; set; }
+        public DateTime tdEnddate { get; set; }
 
         [DataMember]
-        public string tdStartdate { get; set; }
+        public DateTime tdStartdate { get; set; }
 
         [DataMember]
-        public string tnOnlySpecialjv { get; set; }
+        public int tnOnlySpecialjv { get; set; }
 
         [DataMember]
         public string tcEndjvnumber { get; set; }

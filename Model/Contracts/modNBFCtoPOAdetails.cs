@@ -14,6 +14,6 @@ namespace Model
         public string NSTKPICKUP { get; set; }
 
         [DataMember]
-        public string Indexvalue { get; set; }
+        public int Indexvalue { get; set; }
     }
 }

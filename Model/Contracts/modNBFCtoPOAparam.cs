@@ -8,13 +8,13 @@ namespace Model
     public class modNBFCtoPOAparam
     {
         [DataMember]
-        public string SelectedCriteria { get; set; }
+        public List<ComboBoxData> SelectedCriteria { get; set; }
 
         [DataMember]
-        public string SelectedBranch { get; set; }
+        public List<BranchHoldDetails> SelectedBranch { get; set; }
 
         [DataMember]
-        public string SelectedDp { get; set; }
+        public List<GetBenMaster> SelectedDp { get; set; }
 
         [DataMember]
         public string SelectedBeneficiary { get; set; }
@@ -23,22 +23,22 @@ namespace Model
         public string DateSetting { get; set; }
 
         [DataMember]
-        public string Execdt { get; set; }
+        public DateTime Execdt { get; set; }
 
         [DataMember]
-        public string PoaHldgdt { get; set; }
+        public DateTime PoaHldgdt { get; set; }
 
         [DataMember]
-        public string Poadate { get; set; }
+        public DateTime Poadate { get; set; }
 
         [DataMember]
-        public string Transferdt { get; set; }
+        public DateTime Transferdt { get; set; }
 
         [DataMember]
-        public string Trasdt { get; set; }
+        public DateTime Trasdt { get; set; }
 
         [DataMember]
-        public string tnAdditionalpercentage { get; set; }
+        public double tnAdditionalpercentage { get; set; }
 
         [DataMember]
         public string DisableCtrl { get; set; }

@@ -11,6 +11,6 @@ namespace Model
         public string icgroupcode { get; set; }
 
         [DataMember]
-        public string invarmargin { get; set; }
+        public double invarmargin { get; set; }
     }
 }

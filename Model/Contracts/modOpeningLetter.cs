@@ -26,6 +26,6 @@ namespace Model
         public string BRANCHCODE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
     }
 }

@@ -14,15 +14,15 @@ namespace Model
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string DOPDATE { get; set; }
+        public DateTime DOPDATE { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public int NQUANTITY { get; set; }
 
         [DataMember]
-        public string NTRANSACTION { get; set; }
+        public double NTRANSACTION { get; set; }
 
         [DataMember]
-        public string NVALUATION { get; set; }
+        public int NVALUATION { get; set; }
     }
 }

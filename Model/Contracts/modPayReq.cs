@@ -11,10 +11,10 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string Token { get; set; }
+        public int Token { get; set; }
 
         [DataMember]
-        public string nSource { get; set; }
+        public int nSource { get; set; }
 
         [DataMember]
         public string BankAccNumber { get; set; }

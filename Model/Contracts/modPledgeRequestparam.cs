@@ -8,7 +8,7 @@ namespace Model
     public class modPledgeRequestparam
     {
         [DataMember]
-        public string tnPledgeSerialno { get; set; }
+        public int? tnPledgeSerialno { get; set; }
 
         [DataMember]
         public string FormType { get; set; }
@@ -17,13 +17,13 @@ namespace Model
         public string PledgeeIDCode { get; set; }
 
         [DataMember]
-        public string nEntireBranch { get; set; }
+        public int nEntireBranch { get; set; }
 
         [DataMember]
-        public string nEntireregion { get; set; }
+        public int nEntireregion { get; set; }
 
         [DataMember]
-        public string nEntirezone { get; set; }
+        public int nEntirezone { get; set; }
 
         [DataMember]
         public string tcUserAction { get; set; }
@@ -47,12 +47,12 @@ namespace Model
         public string PledgeeID { get; set; }
 
         [DataMember]
-        public string tdExecDate { get; set; }
+        public DateTime tdExecDate { get; set; }
 
         [DataMember]
-        public string tdHoldingupto { get; set; }
+        public DateTime tdHoldingupto { get; set; }
 
         [DataMember]
-        public string tdTransferDate { get; set; }
+        public DateTime tdTransferDate { get; set; }
     }
 }

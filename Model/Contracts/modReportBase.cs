@@ -14,7 +14,7 @@ namespace Model
         public string CPRODUCTFILTER { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string nAngleselection { get; set; }

@@ -14,25 +14,25 @@ namespace Model
         public string CountMSgCode { get; set; }
 
         [DataMember]
-        public string nEntireClient { get; set; }
+        public int nEntireClient { get; set; }
 
         [DataMember]
-        public string nEntireFirm { get; set; }
+        public int nEntireFirm { get; set; }
 
         [DataMember]
-        public string nEntireMsg { get; set; }
+        public int nEntireMsg { get; set; }
 
         [DataMember]
-        public string nEntireregion { get; set; }
+        public int nEntireregion { get; set; }
 
         [DataMember]
-        public string nEntirezone { get; set; }
+        public int nEntirezone { get; set; }
 
         [DataMember]
-        public string FromDate { get; set; }
+        public DateTime FromDate { get; set; }
 
         [DataMember]
-        public string ToDate { get; set; }
+        public DateTime ToDate { get; set; }
 
         [DataMember]
         public string cFirm { get; set; }

@@ -38,7 +38,7 @@ namespace Model
         public string gvnDepository { get; set; }
 
         [DataMember]
-        public string DEXECDATE { get; set; }
+        public DateTime? DEXECDATE { get; set; }
 
         [DataMember]
         public string CDCNAME { get; set; }

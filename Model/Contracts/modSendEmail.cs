@@ -8,24 +8,24 @@ namespace Model
     public class modSendEmail
     {
         [DataMember]
-        public string EndFindate { get; set; }
+        public DateTime EndFindate { get; set; }
 
         [DataMember]
-        public string Illiquiddate { get; set; }
+        public DateTime Illiquiddate { get; set; }
 
         [DataMember]
-        public string StrFindate { get; set; }
+        public DateTime StrFindate { get; set; }
 
         [DataMember]
-        public string dtemaildate { get; set; }
+        public DateTime dtemaildate { get; set; }
 
         [DataMember]
-        public string dttilldate { get; set; }
+        public DateTime dttilldate { get; set; }
 
         [DataMember]
-        public string dttilldate2 { get; set; }
+        public DateTime dttilldate2 { get; set; }
 
         [DataMember]
-        public string dttransdate { get; set; }
+        public DateTime dttransdate { get; set; }
     }
 }

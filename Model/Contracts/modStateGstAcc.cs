@@ -26,7 +26,7 @@ namespace Model
         public string cState { get; set; }
 
         [DataMember]
-        public string nAccType { get; set; }
+        public int nAccType { get; set; }
 
         [DataMember]
         public string tcOptionName { get; set; }

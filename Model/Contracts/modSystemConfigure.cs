@@ -8,7 +8,7 @@ namespace Model.SystemSupport
     public class modSystemConfigure
     {
         [DataMember]
-        public string NMEMORYSIZE { get; set; }
+        public long NMEMORYSIZE { get; set; }
 
         [DataMember]
         public string CBIOSVENDOR { get; set; }
@@ -41,16 +41,16 @@ namespace Model.SystemSupport
         public string CNETWORKCARDDESCRIPTION { get; set; }
 
         [DataMember]
-        public string NLOGICALDRIVECAPACITY { get; set; }
+        public long NLOGICALDRIVECAPACITY { get; set; }
 
         [DataMember]
-        public string NOSBUILD { get; set; }
+        public long NOSBUILD { get; set; }
 
         [DataMember]
-        public string NOSTYPE { get; set; }
+        public long NOSTYPE { get; set; }
 
         [DataMember]
-        public string NPROCESSORSPEED { get; set; }
+        public long NPROCESSORSPEED { get; set; }
 
         [DataMember]
         public string CFIRMNUMBER { get; set; }
@@ -65,18 +65,18 @@ namespace Model.SystemSupport
         public string COPERATOR { get; set; }
 
         [DataMember]
-        public string DBIOSDATE { get; set; }
+        public DateTime DBIOSDATE { get; set; }
 
         [DataMember]
-        public string NCDROMPRESENT { get; set; }
+        public int NCDROMPRESENT { get; set; }
 
         [DataMember]
-        public string NDRIVECAPACITY { get; set; }
+        public long NDRIVECAPACITY { get; set; }
 
         [DataMember]
-        public string NLARGEDISKSPACE { get; set; }
+        public int NLARGEDISKSPACE { get; set; }
 
         [DataMember]
-        public string NOSVERSION { get; set; }
+        public int NOSVERSION { get; set; }
     }
 }

@@ -8,10 +8,10 @@ namespace Model
     public class modTrnasBillDataCheckparam
     {
         [DataMember]
-        public string FromDate { get; set; }
+        public DateTime FromDate { get; set; }
 
         [DataMember]
-        public string ToDate { get; set; }
+        public DateTime ToDate { get; set; }
 
         [DataMember]
         public string Exchange { get; set; }

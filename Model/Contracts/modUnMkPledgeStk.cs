@@ -8,7 +8,7 @@ namespace Model
     public class modUnMkPledgeStk
     {
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string cEditFlag { get; set; }
@@ -17,7 +17,7 @@ namespace Model
         public string cScripcode { get; set; }
 
         [DataMember]
-        public string dDtoftran { get; set; }
+        public DateTime dDtoftran { get; set; }
 
         [DataMember]
         public string cPledgeCode { get; set; }

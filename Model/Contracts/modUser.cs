@@ -41,7 +41,7 @@ namespace Model
         public string FromEmailDisplayName { get; set; }
 
         [DataMember]
-        public string OleClass { get; set; }
+        public bool OleClass { get; set; }
 
         [DataMember]
         public string Password { get; set; }
@@ -56,16 +56,16 @@ namespace Model
         public string Commodity { get; set; }
 
         [DataMember]
-        public string IgnoreDecimal { get; set; }
+        public bool IgnoreDecimal { get; set; }
 
         [DataMember]
-        public string IsNsdlAuthoriseUser { get; set; }
+        public bool IsNsdlAuthoriseUser { get; set; }
 
         [DataMember]
-        public string ShowRunDate { get; set; }
+        public bool ShowRunDate { get; set; }
 
         [DataMember]
-        public string ShowRunTime { get; set; }
+        public bool ShowRunTime { get; set; }
 
         [DataMember]
         public string CorrAddres1 { get; set; }
@@ -92,7 +92,7 @@ namespace Model
         public string Product { get; set; }
 
         [DataMember]
-        public string RequestNo { get; set; }
+        public int RequestNo { get; set; }
 
         [DataMember]
         public string RequestSource { get; set; }

@@ -23,10 +23,10 @@ namespace Model
         public string CDRAWEEBANK { get; set; }
 
         [DataMember]
-        public string NINSTRUMENTAMOUNT { get; set; }
+        public double NINSTRUMENTAMOUNT { get; set; }
 
         [DataMember]
-        public string image { get; set; }
+        public byte[] image { get; set; }
 
         [DataMember]
         public string CLOCATIONNAME { get; set; }

@@ -8,13 +8,13 @@ namespace Model
     public class normalageingsetting
     {
         [DataMember]
-        public string Entirebranch { get; set; }
+        public bool Entirebranch { get; set; }
 
         [DataMember]
-        public string lnEntireExchange { get; set; }
+        public bool lnEntireExchange { get; set; }
 
         [DataMember]
-        public string productselection { get; set; }
+        public bool productselection { get; set; }
 
         [DataMember]
         public string lnExchange { get; set; }
@@ -23,13 +23,13 @@ namespace Model
         public string product { get; set; }
 
         [DataMember]
-        public string amt { get; set; }
+        public double? amt { get; set; }
 
         [DataMember]
         public string beneficiary { get; set; }
 
         [DataMember]
-        public string branch { get; set; }
+        public List<GetBranchMaster> branch { get; set; }
 
         [DataMember]
         public string cashpayindate { get; set; }
@@ -44,7 +44,7 @@ namespace Model
         public string fopayindate { get; set; }
 
         [DataMember]
-        public string markclientinactiveabove { get; set; }
+        public double? markclientinactiveabove { get; set; }
 
         [DataMember]
         public string segmentselect { get; set; }
@@ -53,93 +53,93 @@ namespace Model
         public string DateSetting { get; set; }
 
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
-        public string createdate { get; set; }
+        public bool createdate { get; set; }
 
         [DataMember]
-        public string defaultsqoff { get; set; }
+        public bool defaultsqoff { get; set; }
 
         [DataMember]
-        public string drcr { get; set; }
+        public bool drcr { get; set; }
 
         [DataMember]
-        public string excludeinstitution { get; set; }
+        public bool excludeinstitution { get; set; }
 
         [DataMember]
-        public string ignoreCTClprovider { get; set; }
+        public bool ignoreCTClprovider { get; set; }
 
         [DataMember]
-        public string ignorebouncecheque { get; set; }
+        public bool ignorebouncecheque { get; set; }
 
         [DataMember]
-        public string ignoreoffsetentries { get; set; }
+        public bool ignoreoffsetentries { get; set; }
 
         [DataMember]
-        public string ignorepreviousyear { get; set; }
+        public bool ignorepreviousyear { get; set; }
 
         [DataMember]
-        public string ignorespan { get; set; }
+        public bool ignorespan { get; set; }
 
         [DataMember]
-        public string includeBouncedCheques { get; set; }
+        public bool includeBouncedCheques { get; set; }
 
         [DataMember]
-        public string includesetupacc { get; set; }
+        public bool includesetupacc { get; set; }
 
         [DataMember]
-        public string mergemargin { get; set; }
+        public bool mergemargin { get; set; }
 
         [DataMember]
-        public string onlyreconciledentries { get; set; }
+        public bool onlyreconciledentries { get; set; }
 
         [DataMember]
-        public string ontransdate { get; set; }
+        public bool ontransdate { get; set; }
 
         [DataMember]
-        public string runningbalmethod { get; set; }
+        public bool runningbalmethod { get; set; }
 
         [DataMember]
-        public string sebiageing { get; set; }
+        public bool sebiageing { get; set; }
 
         [DataMember]
-        public string terminalcode { get; set; }
+        public bool terminalcode { get; set; }
 
         [DataMember]
-        public string tntotaldays1 { get; set; }
+        public short tntotaldays1 { get; set; }
 
         [DataMember]
-        public string tntotaldays10 { get; set; }
+        public int tntotaldays10 { get; set; }
 
         [DataMember]
-        public string tntotaldays11 { get; set; }
+        public int tntotaldays11 { get; set; }
 
         [DataMember]
-        public string tntotaldays12 { get; set; }
+        public int tntotaldays12 { get; set; }
 
         [DataMember]
-        public string tntotaldays2 { get; set; }
+        public short tntotaldays2 { get; set; }
 
         [DataMember]
-        public string tntotaldays3 { get; set; }
+        public short tntotaldays3 { get; set; }
 
         [DataMember]
-        public string tntotaldays4 { get; set; }
+        public int tntotaldays4 { get; set; }
 
         [DataMember]
-        public string tntotaldays5 { get; set; }
+        public int tntotaldays5 { get; set; }
 
         [DataMember]
-        public string tntotaldays6 { get; set; }
+        public int tntotaldays6 { get; set; }
 
         [DataMember]
-        public string tntotaldays7 { get; set; }
+        public int tntotaldays7 { get; set; }
 
         [DataMember]
-        public string tntotaldays8 { get; set; }
+        public int tntotaldays8 { get; set; }
 
         [DataMember]
-        public string tntotaldays9 { get; set; }
+        public int tntotaldays9 { get; set; }
     }
 }

@@ -11,16 +11,16 @@ namespace Model
         public string DateSetting { get; set; }
 
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
-        public string nchkAccruedInterest { get; set; }
+        public bool nchkAccruedInterest { get; set; }
 
         [DataMember]
-        public string nchkEntireExchange { get; set; }
+        public bool nchkEntireExchange { get; set; }
 
         [DataMember]
-        public string nchkEntireFirmnumber { get; set; }
+        public bool nchkEntireFirmnumber { get; set; }
 
         [DataMember]
         public string cboSelectionCriteria { get; set; }
@@ -59,6 +59,6 @@ namespace Model
         public string tnlosspercentage { get; set; }
 
         [DataMember]
-        public string tnspinage { get; set; }
+        public decimal tnspinage { get; set; }
     }
 }

@@ -11,19 +11,19 @@ namespace Model
         public string Cincentivetype { get; set; }
 
         [DataMember]
-        public string ENDRS { get; set; }
+        public double ENDRS { get; set; }
 
         [DataMember]
-        public string Naccountopen { get; set; }
+        public int Naccountopen { get; set; }
 
         [DataMember]
-        public string Naccountopencross { get; set; }
+        public int Naccountopencross { get; set; }
 
         [DataMember]
-        public string Nincentiverate { get; set; }
+        public double Nincentiverate { get; set; }
 
         [DataMember]
-        public string STARTS { get; set; }
+        public double STARTS { get; set; }
 
         [DataMember]
         public string cClientCode { get; set; }

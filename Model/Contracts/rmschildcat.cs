@@ -23,7 +23,7 @@ namespace Model
         public string CALLLEVELCATEGORY { get; set; }
 
         [DataMember]
-        public string dTransactionDate { get; set; }
+        public DateTime dTransactionDate { get; set; }
 
         [DataMember]
         public string CCHILDLEVELCATEGORY { get; set; }
@@ -41,7 +41,7 @@ namespace Model
         public string NGROSSEXPOSUREDERLIMIT { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public double NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string NTURNOVERLIMIT { get; set; }

@@ -26,21 +26,21 @@ namespace Model
         public string icuact { get; set; }
 
         [DataMember]
-        public string inbooknumber { get; set; }
+        public long inbooknumber { get; set; }
 
         [DataMember]
-        public string inendslipnumber { get; set; }
+        public long inendslipnumber { get; set; }
 
         [DataMember]
-        public string inentriesallowed { get; set; }
+        public long inentriesallowed { get; set; }
 
         [DataMember]
-        public string instartslipnumber { get; set; }
+        public long instartslipnumber { get; set; }
 
         [DataMember]
-        public string intotalpages { get; set; }
+        public long intotalpages { get; set; }
 
         [DataMember]
-        public string inused { get; set; }
+        public int inused { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string STATUS { get; set; }
 
         [DataMember]
-        public string _NSEL { get; set; }
+        public bool _NSEL { get; set; }
 
         [DataMember]
         public string _EXCHCODE { get; set; }
@@ -23,6 +23,6 @@ namespace Model
         public string _OPDATE { get; set; }
 
         [DataMember]
-        public string _VALLAN { get; set; }
+        public int _VALLAN { get; set; }
     }
 }

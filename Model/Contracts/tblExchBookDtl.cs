@@ -26,13 +26,13 @@ namespace Model
         public string CEXCHCODE { get; set; }
 
         [DataMember]
-        public string NSETTLEMENT { get; set; }
+        public double NSETTLEMENT { get; set; }
 
         [DataMember]
         public string AccountCode { get; set; }
 
         [DataMember]
-        public string DTRANDATE { get; set; }
+        public DateTime DTRANDATE { get; set; }
 
         [DataMember]
         public string CGROUPNAME { get; set; }
@@ -44,13 +44,13 @@ namespace Model
         public string DENDDATE { get; set; }
 
         [DataMember]
-        public string DJVDATE { get; set; }
+        public DateTime DJVDATE { get; set; }
 
         [DataMember]
         public string JVNUMBER { get; set; }
 
         [DataMember]
-        public string NCOUNTER { get; set; }
+        public int NCOUNTER { get; set; }
 
         [DataMember]
         public string Narration1 { get; set; }

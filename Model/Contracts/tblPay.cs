@@ -20,7 +20,7 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string PayReq { get; set; }
+        public double PayReq { get; set; }
 
         [DataMember]
         public string cIfsccode { get; set; }
@@ -47,7 +47,7 @@ namespace Model
         public string Finamt2 { get; set; }
 
         [DataMember]
-        public string nSource { get; set; }
+        public int nSource { get; set; }
 
         [DataMember]
         public string CSTATUS { get; set; }

@@ -14,6 +14,6 @@ namespace Model
         public string CTABNAME { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public int NSelect { get; set; }
     }
 }

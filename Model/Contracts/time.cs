@@ -7,6 +7,7 @@ namespace Model
     [DataContract]
     public enum time
     {
-        [EnumMember] DebarredEntityParam
+        [EnumMember]
+        DebarredEntityParam
     }
 }

@@ -5,9 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class ListContainerObj
+    public class mtfstockmovement
     {
-        [DataMember]
-        public string Count { get; set; }
     }
 }

@@ -5,8 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public enum Encryption
+    public class NCDClientBen
     {
-        [EnumMember] EncryptionAlgorithm
     }
 }

@@ -5,9 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class WebClientClient
+    public class GeneralClass
     {
-        [DataMember]
-        public string GetCompleted { get; set; }
     }
 }

@@ -5,15 +5,15 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class FinancePrint
+    public class ProductMaster
     {
         [DataMember]
-        public string cboSendOutputto { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string AnimationType { get; set; }
+        public string CPRODTYPE { get; set; }
 
         [DataMember]
-        public string Title { get; set; }
+        public string CPRODUCTDESCRIPTION { get; set; }
     }
 }

@@ -5,10 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public enum ListHelper
+    public class GETAllTimeStampEntry
     {
-        [EnumMember] copy,
-        [EnumMember] copyObject,
-        [EnumMember] copyListObject
     }
 }
