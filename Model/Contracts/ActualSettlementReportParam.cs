@@ -23,10 +23,10 @@ namespace Model
         public string NTOTAL1 { get; set; }
 
         [DataMember]
-        public string NDEPOSITEEXCHANGE { get; set; }
+        public double NDEPOSITEEXCHANGE { get; set; }
 
         [DataMember]
-        public string NDEPOSITEFUND { get; set; }
+        public double NDEPOSITEFUND { get; set; }
 
         [DataMember]
         public string NBENVALUE { get; set; }
@@ -35,7 +35,7 @@ namespace Model
         public string NCLRCLIENTBANKBAL { get; set; }
 
         [DataMember]
-        public string NTOTAL2 { get; set; }
+        public int NTOTAL2 { get; set; }
 
         [DataMember]
         public string NTOTALCREDITOR { get; set; }

@@ -11,10 +11,10 @@ namespace Model
         public double nCreditamt { get; set; }
 
         [DataMember]
-        public decimal nDebitamt { get; set; }
+        public int nDebitamt { get; set; }
 
         [DataMember]
-        public double nEntrynumber { get; set; }
+        public int nEntrynumber { get; set; }
 
         [DataMember]
         public bool isSelected { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string NRATEPERSHARE { get; set; }
+        public int NRATEPERSHARE { get; set; }
 
         [DataMember]
         public long JVNUMBER { get; set; }

@@ -53,7 +53,7 @@ namespace Model
         public DateTime MarketRateDate { get; set; }
 
         [DataMember]
-        public string POADate { get; set; }
+        public DateTime POADate { get; set; }
 
         [DataMember]
         public int ProductSelected { get; set; }

@@ -24,5 +24,26 @@ namespace Model
 
         [DataMember]
         public string GroupName { get; set; }
+
+        [DataMember]
+        public string _nexchcode { get; set; }
+
+        [DataMember]
+        public string CEXCHANGE { get; set; }
+
+        [DataMember]
+        public string CTCLCD { get; set; }
+
+        [DataMember]
+        public string EXCHANGE { get; set; }
+
+        [DataMember]
+        public string Exchange { get; set; }
+
+        [DataMember]
+        public string EXCODE { get; set; }
+
+        [DataMember]
+        public int NEXCHCD { get; set; }
     }
 }

@@ -20,10 +20,10 @@ namespace Model
         public string CPRODUCTNAME { get; set; }
 
         [DataMember]
-        public string NENTIREEXCHANGE { get; set; }
+        public int NENTIREEXCHANGE { get; set; }
 
         [DataMember]
-        public string NENTIREPRODUCT { get; set; }
+        public int NENTIREPRODUCT { get; set; }
 
         [DataMember]
         public int OptOption { get; set; }
@@ -38,13 +38,13 @@ namespace Model
         public string CZONEFILTER { get; set; }
 
         [DataMember]
-        public string NENTIREBRANCH { get; set; }
+        public int NENTIREBRANCH { get; set; }
 
         [DataMember]
-        public string NENTIREREGION { get; set; }
+        public int NENTIREREGION { get; set; }
 
         [DataMember]
-        public string NENTIREZONE { get; set; }
+        public int NENTIREZONE { get; set; }
 
         [DataMember]
         public string CFIRMFILTER { get; set; }

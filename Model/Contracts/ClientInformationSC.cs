@@ -50,7 +50,7 @@ namespace Model
         public string Telphone1per { get; set; }
 
         [DataMember]
-        public int Pincodeper { get; set; }
+        public string Pincodeper { get; set; }
 
         [DataMember]
         public string Address1cor { get; set; }
@@ -77,7 +77,7 @@ namespace Model
         public string Middlename { get; set; }
 
         [DataMember]
-        public int Pincodecor { get; set; }
+        public string Pincodecor { get; set; }
 
         [DataMember]
         public string Telphone2per { get; set; }
@@ -179,7 +179,7 @@ namespace Model
         public bool Cwarehousingclient { get; set; }
 
         [DataMember]
-        public bool Nstorenetratein4Digit { get; set; }
+        public string Nstorenetratein4Digit { get; set; }
 
         [DataMember]
         public bool CMarginclient { get; set; }

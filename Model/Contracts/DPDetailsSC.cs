@@ -41,7 +41,7 @@ namespace Model
         public bool Ndefault { get; set; }
 
         [DataMember]
-        public int Productcode { get; set; }
+        public short Productcode { get; set; }
 
         [DataMember]
         public string Productname { get; set; }

@@ -47,7 +47,7 @@ namespace Model
         public string CLDPCode { get; set; }
 
         [DataMember]
-        public string ClientDebitBalance { get; set; }
+        public decimal ClientDebitBalance { get; set; }
 
         [DataMember]
         public double MarketRate { get; set; }

@@ -122,7 +122,7 @@ namespace Model
         public int NENTIRESERIES { get; set; }
 
         [DataMember]
-        public string NNSDLEDPM { get; set; }
+        public int NNSDLEDPM { get; set; }
 
         [DataMember]
         public int NREASONCODE { get; set; }

@@ -131,7 +131,7 @@ namespace Model
         public string NamingConvention { get; set; }
 
         [DataMember]
-        public string ShowLedgerDetails { get; set; }
+        public int ShowLedgerDetails { get; set; }
 
         [DataMember]
         public int AlphaSel { get; set; }

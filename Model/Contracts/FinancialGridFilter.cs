@@ -77,7 +77,7 @@ namespace Model
         public int tnEconfirmFlag { get; set; }
 
         [DataMember]
-        public string ShowPageNumber { get; set; }
+        public bool ShowPageNumber { get; set; }
 
         [DataMember]
         public string tcCDSL_Software { get; set; }

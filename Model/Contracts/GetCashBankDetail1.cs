@@ -8,6 +8,6 @@ namespace Model
     public class GetCashBankDetail1
     {
         [DataMember]
-        public string FINOPEN { get; set; }
+        public int FINOPEN { get; set; }
     }
 }

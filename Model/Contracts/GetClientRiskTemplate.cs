@@ -17,7 +17,7 @@ namespace Model
         public int? NROWNUMBER { get; set; }
 
         [DataMember]
-        public string RiskID { get; set; }
+        public int RiskID { get; set; }
 
         [DataMember]
         public string RiskIDName { get; set; }

@@ -86,7 +86,7 @@ namespace Model
         public string NOWCOMMODITYGROUP { get; set; }
 
         [DataMember]
-        public string NPHYSICAL { get; set; }
+        public int NPHYSICAL { get; set; }
 
         [DataMember]
         public string NPRICEDENOMINATOR { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string IGNORECLIENT { get; set; }
 
         [DataMember]
-        public string MARKET { get; set; }
+        public int MARKET { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class GetProductMaster : IDisposable
     {
         [DataMember]
-        public double NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string CPRODUCTDESCRIPTION { get; set; }
@@ -41,10 +41,10 @@ namespace Model
         public string CTRADESUFFIX { get; set; }
 
         [DataMember]
-        public string NASIANSUFFIX { get; set; }
+        public int NASIANSUFFIX { get; set; }
 
         [DataMember]
-        public string NEQUATEFRONTENDCODE { get; set; }
+        public int NEQUATEFRONTENDCODE { get; set; }
 
         [DataMember]
         public string CASIANDRBALANCE { get; set; }

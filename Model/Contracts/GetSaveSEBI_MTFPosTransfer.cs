@@ -41,12 +41,12 @@ namespace Model
         public string DateSetting { get; set; }
 
         [DataMember]
-        public string nntxtBuffPer { get; set; }
+        public double nntxtBuffPer { get; set; }
 
         [DataMember]
-        public string nntxtIgAmt { get; set; }
+        public double nntxtIgAmt { get; set; }
 
         [DataMember]
-        public string ntxtvoucher { get; set; }
+        public double ntxtvoucher { get; set; }
     }
 }

@@ -38,7 +38,7 @@ namespace Model
         public string DateSetting { get; set; }
 
         [DataMember]
-        public string ctxtCheque { get; set; }
+        public double ctxtCheque { get; set; }
 
         [DataMember]
         public bool lchkIgNBFC { get; set; }
@@ -50,6 +50,6 @@ namespace Model
         public double nchkDedDay { get; set; }
 
         [DataMember]
-        public string ntxtBatchNo { get; set; }
+        public double ntxtBatchNo { get; set; }
     }
 }

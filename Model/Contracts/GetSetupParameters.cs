@@ -29,7 +29,7 @@ namespace Model
         public string cUccregdcutofftime { get; set; }
 
         [DataMember]
-        public string _DLDStartDate { get; set; }
+        public DateTime _DLDStartDate { get; set; }
 
         [DataMember]
         public long NNbfcBreakupValue { get; set; }

@@ -35,7 +35,7 @@ namespace Model
         public int NPrintBullBear { get; set; }
 
         [DataMember]
-        public string NPrintNetOSSumm { get; set; }
+        public int NPrintNetOSSumm { get; set; }
 
         [DataMember]
         public int NPrintSripSpan { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public getSettlementMaster SelectedBseEXchItem { get; set; }
 
         [DataMember]
-        public string Trasdt { get; set; }
+        public DateTime? Trasdt { get; set; }
 
         [DataMember]
         public string ExchCode { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string UserAction { get; set; }
 
         [DataMember]
-        public object[] jobType { get; set; }
+        public JobType jobType { get; set; }
 
         [DataMember]
         public object[] JobName { get; set; }

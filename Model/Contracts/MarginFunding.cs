@@ -17,10 +17,10 @@ namespace Model
         public string CMODEOFTRANSFER { get; set; }
 
         [DataMember]
-        public string NCRBAL { get; set; }
+        public double NCRBAL { get; set; }
 
         [DataMember]
-        public double NAMTREQUEST { get; set; }
+        public int NAMTREQUEST { get; set; }
 
         [DataMember]
         public string NSERVICETAX { get; set; }

@@ -180,5 +180,8 @@ namespace Model
 
         [DataMember]
         public string grossCheck { get; set; }
+
+        [DataMember]
+        public int Count { get; set; }
     }
 }

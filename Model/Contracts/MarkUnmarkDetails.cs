@@ -11,6 +11,6 @@ namespace Model
         public string RowState { get; set; }
 
         [DataMember]
-        public string ORIGNALNO { get; set; }
+        public int ORIGNALNO { get; set; }
     }
 }

@@ -38,7 +38,7 @@ namespace Model
         public string Cnomineetel2 { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string Cnomineefaxno { get; set; }
@@ -53,7 +53,7 @@ namespace Model
         public string cNomineeProofID { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string Cnomineename { get; set; }
@@ -83,7 +83,7 @@ namespace Model
         public string cNomineevid { get; set; }
 
         [DataMember]
-        public string nNomineesharepper { get; set; }
+        public int nNomineesharepper { get; set; }
 
         [DataMember]
         public string Dtnomineedob { get; set; }

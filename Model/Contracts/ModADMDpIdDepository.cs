@@ -17,7 +17,7 @@ namespace Model
         public string CGIVDEPOSITORY { get; set; }
 
         [DataMember]
-        public string NPRODCODE { get; set; }
+        public int NPRODCODE { get; set; }
 
         [DataMember]
         public string cExchange { get; set; }

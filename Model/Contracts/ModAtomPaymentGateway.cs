@@ -50,7 +50,7 @@ namespace Model
         public string CVOUCHERSERIES { get; set; }
 
         [DataMember]
-        public string NTRANSACTIONAMT { get; set; }
+        public int NTRANSACTIONAMT { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }

@@ -26,7 +26,7 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public decimal NQUANTITY { get; set; }
+        public double NQUANTITY { get; set; }
 
         [DataMember]
         public double ORIGNALNFINAL_RAT1 { get; set; }
@@ -92,7 +92,7 @@ namespace Model
         public string NTRANSACTION { get; set; }
 
         [DataMember]
-        public decimal nLotQuantity { get; set; }
+        public double nLotQuantity { get; set; }
 
         [DataMember]
         public string CBOOKTYPE { get; set; }
@@ -137,7 +137,7 @@ namespace Model
         public string NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string NSUBTRANSACTION { get; set; }
+        public long NSUBTRANSACTION { get; set; }
 
         [DataMember]
         public int NREPLACEPRODCODE { get; set; }

@@ -38,13 +38,13 @@ namespace Model
         public double marginPercent { get; set; }
 
         [DataMember]
-        public int nAllowpoaQty { get; set; }
+        public short nAllowpoaQty { get; set; }
 
         [DataMember]
         public int nCrforsale { get; set; }
 
         [DataMember]
-        public int nStockforDelSell { get; set; }
+        public short nStockforDelSell { get; set; }
 
         [DataMember]
         public double ownOrdersAllowed { get; set; }

@@ -71,7 +71,7 @@ namespace Model
         public int NSTTDIFF { get; set; }
 
         [DataMember]
-        public string NTOTDIFF { get; set; }
+        public int NTOTDIFF { get; set; }
 
         [DataMember]
         public string CADDRESS1 { get; set; }

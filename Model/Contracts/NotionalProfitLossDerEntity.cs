@@ -8,7 +8,7 @@ namespace Model
     public class NotionalProfitLossDerEntity
     {
         [DataMember]
-        public int? DelQty { get; set; }
+        public int DelQty { get; set; }
 
         [DataMember]
         public string ClientCode { get; set; }
@@ -17,7 +17,7 @@ namespace Model
         public string ClientName { get; set; }
 
         [DataMember]
-        public string Mismatch { get; set; }
+        public double? Mismatch { get; set; }
 
         [DataMember]
         public string ExchangeName { get; set; }

@@ -260,7 +260,7 @@ namespace Model
         public bool ignoreMaxFlag1 { get; set; }
 
         [DataMember]
-        public string intEndDate { get; set; }
+        public DateTime intEndDate { get; set; }
 
         [DataMember]
         public string intStartDate { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public double Marketrate { get; set; }
 
         [DataMember]
-        public decimal Quantity { get; set; }
+        public double Quantity { get; set; }
 
         [DataMember]
         public double Netrate { get; set; }
@@ -29,16 +29,16 @@ namespace Model
         public int inProduct { get; set; }
 
         [DataMember]
-        public string InstMark { get; set; }
+        public int InstMark { get; set; }
 
         [DataMember]
-        public string BrokCont { get; set; }
+        public double BrokCont { get; set; }
 
         [DataMember]
         public string nTurnMarketvalue { get; set; }
 
         [DataMember]
-        public string nExLotQuantity { get; set; }
+        public double nExLotQuantity { get; set; }
 
         [DataMember]
         public string Brcode { get; set; }

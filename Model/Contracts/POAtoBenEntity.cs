@@ -50,10 +50,10 @@ namespace Model
         public string DateSetting { get; set; }
 
         [DataMember]
-        public string lnHairCut { get; set; }
+        public int lnHairCut { get; set; }
 
         [DataMember]
-        public string lnIgnoreAmt { get; set; }
+        public int lnIgnoreAmt { get; set; }
 
         [DataMember]
         public string cSelectionCriteriaValMemb { get; set; }

@@ -20,7 +20,7 @@ namespace Model
         public string IFSCCode { get; set; }
 
         [DataMember]
-        public double ReceivedAmt { get; set; }
+        public double? ReceivedAmt { get; set; }
 
         [DataMember]
         public string Remark { get; set; }

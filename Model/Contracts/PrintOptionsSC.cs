@@ -17,7 +17,7 @@ namespace Model
         public string cFileName { get; set; }
 
         [DataMember]
-        public string NoofCopies { get; set; }
+        public int NoofCopies { get; set; }
 
         [DataMember]
         public string AlphaSelFrom { get; set; }

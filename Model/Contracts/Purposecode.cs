@@ -8,6 +8,6 @@ namespace Model
     public class Purposecode
     {
         [DataMember]
-        public string NCODE { get; set; }
+        public int NCODE { get; set; }
     }
 }

@@ -30,7 +30,7 @@ namespace Model
         public string Status { get; set; }
 
         [DataMember]
-        public string AmountRequested { get; set; }
+        public int AmountRequested { get; set; }
 
         [DataMember]
         public string ImageRemark { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class ScripCodeSC
     {
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string CSCRIPCODE { get; set; }

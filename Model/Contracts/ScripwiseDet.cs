@@ -11,7 +11,7 @@ namespace Model
         public string Bkdate { get; set; }
 
         [DataMember]
-        public string MrktLot { get; set; }
+        public double? MrktLot { get; set; }
 
         [DataMember]
         public string ScripCode { get; set; }

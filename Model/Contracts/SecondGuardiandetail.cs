@@ -11,7 +11,7 @@ namespace Model
         public bool IsReadOnly { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string c2ndgudianaddress1 { get; set; }
@@ -44,7 +44,7 @@ namespace Model
         public string c2ndgudiantel3 { get; set; }
 
         [DataMember]
-        public int C2ndguardianpincode { get; set; }
+        public string C2ndguardianpincode { get; set; }
 
         [DataMember]
         public string C2ndguardianprefix { get; set; }

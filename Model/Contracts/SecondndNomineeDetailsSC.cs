@@ -74,7 +74,7 @@ namespace Model
         public string c2ndNomineevid { get; set; }
 
         [DataMember]
-        public string n2ndNomineesharepper { get; set; }
+        public int n2ndNomineesharepper { get; set; }
 
         [DataMember]
         public string Dt2ndnomineedob { get; set; }

@@ -11,10 +11,10 @@ namespace Model
         public string cChargeCode { get; set; }
 
         [DataMember]
-        public string nCashPercent { get; set; }
+        public double nCashPercent { get; set; }
 
         [DataMember]
-        public string nCollatralPercent { get; set; }
+        public double nCollatralPercent { get; set; }
 
         [DataMember]
         public double nIncludePOAStock { get; set; }

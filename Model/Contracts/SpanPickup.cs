@@ -20,6 +20,6 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public long NROWNUMBER { get; set; }
     }
 }

@@ -77,7 +77,7 @@ namespace Model
         public string c3rdNomineevid { get; set; }
 
         [DataMember]
-        public string n3rdNomineesharepper { get; set; }
+        public int n3rdNomineesharepper { get; set; }
 
         [DataMember]
         public string Dt3rdnomineedob { get; set; }

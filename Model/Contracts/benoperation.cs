@@ -419,7 +419,7 @@ namespace Model
         public double tnStkHoldLedDr { get; set; }
 
         [DataMember]
-        public string tnage { get; set; }
+        public long tnage { get; set; }
 
         [DataMember]
         public int tnignoreamt { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string DOCUMENTID { get; set; }
 
         [DataMember]
-        public string HolderType { get; set; }
+        public short HolderType { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }

@@ -89,7 +89,7 @@ namespace Model
         public string CINTERNALCODE { get; set; }
 
         [DataMember]
-        public string dEndDate { get; set; }
+        public DateTime? dEndDate { get; set; }
 
         [DataMember]
         public string CCLIENT1 { get; set; }

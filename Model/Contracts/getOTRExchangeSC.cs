@@ -8,10 +8,10 @@ namespace Model
     public class getOTRExchangeSC
     {
         [DataMember]
-        public decimal NOURQUANTITY { get; set; }
+        public double NOURQUANTITY { get; set; }
 
         [DataMember]
-        public double NEXCHVALUE { get; set; }
+        public decimal NEXCHVALUE { get; set; }
 
         [DataMember]
         public int NSTATE { get; set; }

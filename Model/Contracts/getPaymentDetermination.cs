@@ -11,7 +11,7 @@ namespace Model
         public string FromBranch { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string BankCode { get; set; }

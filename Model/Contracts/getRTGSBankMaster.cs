@@ -8,7 +8,7 @@ namespace Model
     public class getRTGSBankMaster
     {
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string RTGSBankName { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public double VALLAN { get; set; }
+        public decimal VALLAN { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }
@@ -108,5 +108,11 @@ namespace Model
 
         [DataMember]
         public string _EXCHGRPVal { get; set; }
+
+        [DataMember]
+        public string tcexcode { get; set; }
+
+        [DataMember]
+        public string tcsegcode { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string CEXCHCODE { get; set; }
 
         [DataMember]
-        public string NSTARTSLIPNUMBER { get; set; }
+        public int NSTARTSLIPNUMBER { get; set; }
 
         [DataMember]
         public string NUSED { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string NENDSLIPNUMBER { get; set; }
 
         [DataMember]
-        public string NBOOKNUMBER { get; set; }
+        public long NBOOKNUMBER { get; set; }
 
         [DataMember]
         public string ICPREFIX { get; set; }

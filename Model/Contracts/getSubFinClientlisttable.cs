@@ -20,6 +20,6 @@ namespace Model
         public int NCAMOUNT { get; set; }
 
         [DataMember]
-        public decimal NDAMOUNT { get; set; }
+        public int NDAMOUNT { get; set; }
     }
 }

@@ -8,10 +8,10 @@ namespace Model
     public class getglobalchargesgrid
     {
         [DataMember]
-        public string ENDDATE { get; set; }
+        public DateTime? ENDDATE { get; set; }
 
         [DataMember]
-        public string EFFDATE { get; set; }
+        public DateTime EFFDATE { get; set; }
 
         [DataMember]
         public string CACPOSTING { get; set; }

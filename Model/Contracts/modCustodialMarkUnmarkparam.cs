@@ -8,7 +8,7 @@ namespace Model
     public class modCustodialMarkUnmarkparam
     {
         [DataMember]
-        public string Trasdt { get; set; }
+        public DateTime? Trasdt { get; set; }
 
         [DataMember]
         public int tnAngleselection { get; set; }

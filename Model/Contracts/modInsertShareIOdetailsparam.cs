@@ -53,13 +53,13 @@ namespace Model
         public double? Qty { get; set; }
 
         [DataMember]
-        public double? Qty2 { get; set; }
+        public int Qty2 { get; set; }
 
         [DataMember]
         public string ThirdCode { get; set; }
 
         [DataMember]
-        public string Trasdt { get; set; }
+        public DateTime Trasdt { get; set; }
 
         [DataMember]
         public string CName { get; set; }

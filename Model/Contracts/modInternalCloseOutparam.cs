@@ -17,7 +17,7 @@ namespace Model
         public int nOnMarketRate { get; set; }
 
         [DataMember]
-        public string Trasdt { get; set; }
+        public DateTime? Trasdt { get; set; }
 
         [DataMember]
         public string cmbCloseout { get; set; }

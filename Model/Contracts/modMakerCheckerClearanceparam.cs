@@ -8,13 +8,13 @@ namespace Model
     public class modMakerCheckerClearanceparam
     {
         [DataMember]
-        public string tnParticularexchange { get; set; }
+        public int tnParticularexchange { get; set; }
 
         [DataMember]
         public string tcBranchcode { get; set; }
 
         [DataMember]
-        public string tnEntirebranch { get; set; }
+        public int tnEntirebranch { get; set; }
 
         [DataMember]
         public int tnProductcode { get; set; }

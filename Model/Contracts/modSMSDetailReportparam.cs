@@ -8,7 +8,7 @@ namespace Model
     public class modSMSDetailReportparam
     {
         [DataMember]
-        public string nEntireBranch { get; set; }
+        public int nEntireBranch { get; set; }
 
         [DataMember]
         public string CountMSgCode { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string CCHEQUENO { get; set; }
 
         [DataMember]
-        public string DDEPOSITDATE { get; set; }
+        public DateTime DDEPOSITDATE { get; set; }
 
         [DataMember]
         public string ImageName { get; set; }

@@ -50,13 +50,13 @@ namespace Model
         public string tcFirmnumber { get; set; }
 
         [DataMember]
-        public string tnHaircut { get; set; }
+        public double tnHaircut { get; set; }
 
         [DataMember]
-        public string tnProfitpercentage { get; set; }
+        public double tnProfitpercentage { get; set; }
 
         [DataMember]
-        public string tnlosspercentage { get; set; }
+        public double tnlosspercentage { get; set; }
 
         [DataMember]
         public decimal tnspinage { get; set; }
