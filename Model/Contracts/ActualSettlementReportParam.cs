@@ -20,13 +20,13 @@ namespace Model
         public DateTime DMARKETDATE { get; set; }
 
         [DataMember]
-        public string NTOTAL1 { get; set; }
+        public double NTOTAL1 { get; set; }
 
         [DataMember]
-        public double NDEPOSITEEXCHANGE { get; set; }
+        public string NDEPOSITEEXCHANGE { get; set; }
 
         [DataMember]
-        public double NDEPOSITEFUND { get; set; }
+        public string NDEPOSITEFUND { get; set; }
 
         [DataMember]
         public string NBENVALUE { get; set; }
@@ -35,7 +35,7 @@ namespace Model
         public string NCLRCLIENTBANKBAL { get; set; }
 
         [DataMember]
-        public int NTOTAL2 { get; set; }
+        public string NTOTAL2 { get; set; }
 
         [DataMember]
         public string NTOTALCREDITOR { get; set; }

@@ -11,10 +11,10 @@ namespace Model
         public double nCreditamt { get; set; }
 
         [DataMember]
-        public int nDebitamt { get; set; }
+        public decimal nDebitamt { get; set; }
 
         [DataMember]
-        public int nEntrynumber { get; set; }
+        public double nEntrynumber { get; set; }
 
         [DataMember]
         public bool isSelected { get; set; }
@@ -44,6 +44,6 @@ namespace Model
         public string chequeNumber { get; set; }
 
         [DataMember]
-        public string nOldBankreco { get; set; }
+        public double nOldBankreco { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class AutoBankStatement
     {
         [DataMember]
-        public double nEntrynumber { get; set; }
+        public int nEntrynumber { get; set; }
 
         [DataMember]
         public string cVouchernumber { get; set; }
@@ -20,7 +20,7 @@ namespace Model
         public double nCreditamount { get; set; }
 
         [DataMember]
-        public decimal nDebitamount { get; set; }
+        public double nDebitamount { get; set; }
 
         [DataMember]
         public string transactionDate { get; set; }
@@ -44,6 +44,6 @@ namespace Model
         public bool isEnabled { get; set; }
 
         [DataMember]
-        public string nOldBankreco { get; set; }
+        public double nOldBankreco { get; set; }
     }
 }

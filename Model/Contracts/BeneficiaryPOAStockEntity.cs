@@ -65,7 +65,7 @@ namespace Model
         public string tcStartscripcode { get; set; }
 
         [DataMember]
-        public string EndDate { get; set; }
+        public DateTime EndDate { get; set; }
 
         [DataMember]
         public int IlliquidCriteria { get; set; }
@@ -77,10 +77,10 @@ namespace Model
         public int LASValuations { get; set; }
 
         [DataMember]
-        public string StartDate { get; set; }
+        public DateTime StartDate { get; set; }
 
         [DataMember]
-        public string tnEntirescrips { get; set; }
+        public int tnEntirescrips { get; set; }
 
         [DataMember]
         public int tnSebimtfclients { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class BentoBendetails
     {
         [DataMember]
-        public double NSTKPICKUP { get; set; }
+        public string NSTKPICKUP { get; set; }
 
         [DataMember]
-        public double NMISMATCHQTY { get; set; }
+        public string NMISMATCHQTY { get; set; }
 
         [DataMember]
         public string CBENDPCODE { get; set; }
@@ -29,7 +29,7 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string NSTKAVAILABLE { get; set; }
+        public double NSTKAVAILABLE { get; set; }
 
         [DataMember]
         public int Indexvalue { get; set; }

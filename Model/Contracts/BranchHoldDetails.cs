@@ -8,7 +8,7 @@ namespace Model
     public class BranchHoldDetails
     {
         [DataMember]
-        public string UGrowhandle { get; set; }
+        public int UGrowhandle { get; set; }
 
         [DataMember]
         public bool Hold { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string DPID { get; set; }
 
         [DataMember]
-        public short? ProdCd { get; set; }
+        public string ProdCd { get; set; }
 
         [DataMember]
         public string cExchange { get; set; }

@@ -26,6 +26,6 @@ namespace Model
         public bool IsDashBoard { get; set; }
 
         [DataMember]
-        public string OptOption { get; set; }
+        public int OptOption { get; set; }
     }
 }

@@ -14,6 +14,6 @@ namespace Model
         public string DTRANSDATE { get; set; }
 
         [DataMember]
-        public string DTRANSACTIONDT { get; set; }
+        public DateTime DTRANSACTIONDT { get; set; }
     }
 }

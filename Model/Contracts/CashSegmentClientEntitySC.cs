@@ -38,6 +38,6 @@ namespace Model
         public DateTime MktDate { get; set; }
 
         [DataMember]
-        public string ProductCode { get; set; }
+        public int ProductCode { get; set; }
     }
 }

@@ -50,7 +50,7 @@ namespace Model
         public string Telphone1per { get; set; }
 
         [DataMember]
-        public string Pincodeper { get; set; }
+        public int Pincodeper { get; set; }
 
         [DataMember]
         public string Address1cor { get; set; }
@@ -77,7 +77,7 @@ namespace Model
         public string Middlename { get; set; }
 
         [DataMember]
-        public string Pincodecor { get; set; }
+        public int Pincodecor { get; set; }
 
         [DataMember]
         public string Telphone2per { get; set; }
@@ -179,10 +179,10 @@ namespace Model
         public bool Cwarehousingclient { get; set; }
 
         [DataMember]
-        public string Nstorenetratein4Digit { get; set; }
+        public bool Nstorenetratein4Digit { get; set; }
 
         [DataMember]
-        public bool CMarginclient { get; set; }
+        public string CMarginclient { get; set; }
 
         [DataMember]
         public string CSubFamilyname { get; set; }
@@ -236,7 +236,7 @@ namespace Model
         public string Caddressproofdescper { get; set; }
 
         [DataMember]
-        public string Cfobrokerage { get; set; }
+        public bool Cfobrokerage { get; set; }
 
         [DataMember]
         public DateTime Dateofbirth { get; set; }

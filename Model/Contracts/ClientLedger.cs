@@ -74,7 +74,7 @@ namespace Model
         public int NAPPROVEDADHOC { get; set; }
 
         [DataMember]
-        public string NSETTLEAMT { get; set; }
+        public int NSETTLEAMT { get; set; }
 
         [DataMember]
         public string nDoneTransaction { get; set; }

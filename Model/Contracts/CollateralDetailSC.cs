@@ -14,7 +14,7 @@ namespace Model
         public DateTime? DCOLRECDATE { get; set; }
 
         [DataMember]
-        public DateTime DEXPIRYDATE { get; set; }
+        public DateTime? DEXPIRYDATE { get; set; }
 
         [DataMember]
         public string CSCRIPCODE { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public int NQUANTITY { get; set; }
 
         [DataMember]
-        public int NCOLLVALUE { get; set; }
+        public double NCOLLVALUE { get; set; }
 
         [DataMember]
         public string CSCRIPNAME { get; set; }
@@ -65,7 +65,7 @@ namespace Model
         public int NMARKETRATE { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }

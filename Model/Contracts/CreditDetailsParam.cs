@@ -8,7 +8,7 @@ namespace Model
     public class CreditDetailsParam
     {
         [DataMember]
-        public string cOptionName { get; set; }
+        public enmOptionNames cOptionName { get; set; }
 
         [DataMember]
         public DateTime dCashPayoutDate { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string OOWNCODE { get; set; }
 
         [DataMember]
-        public DateTime TransactionDate { get; set; }
+        public string TransactionDate { get; set; }
 
         [DataMember]
         public string CashString { get; set; }
@@ -80,7 +80,7 @@ namespace Model
         public int Startsettlement { get; set; }
 
         [DataMember]
-        public string tdPoadate { get; set; }
+        public DateTime tdPoadate { get; set; }
 
         [DataMember]
         public string Backend { get; set; }

@@ -35,13 +35,13 @@ namespace Model
         public string InternalCode { get; set; }
 
         [DataMember]
-        public string MaxDate { get; set; }
+        public DateTime MaxDate { get; set; }
 
         [DataMember]
         public string ActiveFlag { get; set; }
 
         [DataMember]
-        public string AvailableQty { get; set; }
+        public decimal AvailableQty { get; set; }
 
         [DataMember]
         public string CLDPCode { get; set; }
@@ -56,7 +56,7 @@ namespace Model
         public decimal MarketValue { get; set; }
 
         [DataMember]
-        public string MinDate { get; set; }
+        public DateTime MinDate { get; set; }
 
         [DataMember]
         public string PanNumber { get; set; }

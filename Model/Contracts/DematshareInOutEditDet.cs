@@ -8,19 +8,19 @@ namespace Model
     public class DematshareInOutEditDet
     {
         [DataMember]
-        public string Ugrowhandle { get; set; }
+        public int Ugrowhandle { get; set; }
 
         [DataMember]
         public string CEXCHCODE { get; set; }
 
         [DataMember]
-        public DateTime? DDTOFTRAN { get; set; }
+        public string DDTOFTRAN { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }
 
         [DataMember]
-        public string NSETTLEMENT { get; set; }
+        public decimal NSETTLEMENT { get; set; }
 
         [DataMember]
         public string RowState { get; set; }

@@ -74,7 +74,7 @@ namespace Model
         public string CRECDEPOSITORY { get; set; }
 
         [DataMember]
-        public string DTOFTRAN { get; set; }
+        public DateTime? DTOFTRAN { get; set; }
 
         [DataMember]
         public double? NRECQTY { get; set; }

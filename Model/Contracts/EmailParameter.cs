@@ -32,7 +32,7 @@ namespace Model
         public string ReportCode { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime TransactionDate { get; set; }
 
         [DataMember]
         public string Message { get; set; }

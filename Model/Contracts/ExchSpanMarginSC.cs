@@ -47,28 +47,28 @@ namespace Model
         public string CCERTIFICATESUB { get; set; }
 
         [DataMember]
-        public string BBILLFILE { get; set; }
+        public bool BBILLFILE { get; set; }
 
         [DataMember]
-        public string BDAILYMARGINFILE { get; set; }
+        public bool BDAILYMARGINFILE { get; set; }
 
         [DataMember]
-        public string BDEMATIOFILE { get; set; }
+        public bool BDEMATIOFILE { get; set; }
 
         [DataMember]
-        public string BFINANCIALPOSTING { get; set; }
+        public bool BFINANCIALPOSTING { get; set; }
 
         [DataMember]
-        public string BHAVALAFILE { get; set; }
+        public bool BHAVALAFILE { get; set; }
 
         [DataMember]
-        public string BNODELIVERYFILE { get; set; }
+        public bool BNODELIVERYFILE { get; set; }
 
         [DataMember]
-        public string BSAUDAFILE { get; set; }
+        public bool BSAUDAFILE { get; set; }
 
         [DataMember]
-        public string BSHAREIOFILE { get; set; }
+        public bool BSHAREIOFILE { get; set; }
 
         [DataMember]
         public string CSEGMENTPERMITTED { get; set; }
@@ -149,7 +149,7 @@ namespace Model
         public int NSTOCKHOLTRANS { get; set; }
 
         [DataMember]
-        public string Nproductcode { get; set; }
+        public int Nproductcode { get; set; }
 
         [DataMember]
         public string TRFGROUPNAME { get; set; }

@@ -77,7 +77,7 @@ namespace Model
         public int AngleSelectionClient { get; set; }
 
         [DataMember]
-        public string CriteriaEnum { get; set; }
+        public ClientCriteria CriteriaEnum { get; set; }
 
         [DataMember]
         public int EntireSegment { get; set; }

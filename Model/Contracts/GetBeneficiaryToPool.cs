@@ -29,13 +29,13 @@ namespace Model
         public string DepositoryName { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }
 
         [DataMember]
-        public string UsedPages { get; set; }
+        public int UsedPages { get; set; }
 
         [DataMember]
         public string cCertSub { get; set; }
@@ -86,7 +86,7 @@ namespace Model
         public string Address3 { get; set; }
 
         [DataMember]
-        public string BookNumber { get; set; }
+        public int BookNumber { get; set; }
 
         [DataMember]
         public string CITY { get; set; }

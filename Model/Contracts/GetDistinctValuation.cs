@@ -8,7 +8,7 @@ namespace Model
     public class GetDistinctValuation
     {
         [DataMember]
-        public string HairCut { get; set; }
+        public double HairCut { get; set; }
 
         [DataMember]
         public string ROWID { get; set; }

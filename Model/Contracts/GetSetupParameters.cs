@@ -56,7 +56,7 @@ namespace Model
         public DateTime DGlobalStartDate { get; set; }
 
         [DataMember]
-        public string NNbfcMinimumBalance { get; set; }
+        public long NNbfcMinimumBalance { get; set; }
 
         [DataMember]
         public long NSEBIMTFNETWORTH { get; set; }
@@ -284,49 +284,49 @@ namespace Model
         public string Ccinnumber { get; set; }
 
         [DataMember]
-        public string DITRCASHMARKETDATE { get; set; }
+        public DateTime DITRCASHMARKETDATE { get; set; }
 
         [DataMember]
-        public string DITRENDCASHDATE { get; set; }
+        public DateTime DITRENDCASHDATE { get; set; }
 
         [DataMember]
-        public string DITRENDFODATE { get; set; }
+        public DateTime DITRENDFODATE { get; set; }
 
         [DataMember]
-        public string DITRFOMARKETDATE { get; set; }
+        public DateTime DITRFOMARKETDATE { get; set; }
 
         [DataMember]
-        public string DITRSTARTCASHDATE { get; set; }
+        public DateTime DITRSTARTCASHDATE { get; set; }
 
         [DataMember]
-        public string DITRSTARTFODATE { get; set; }
+        public DateTime DITRSTARTFODATE { get; set; }
 
         [DataMember]
-        public string DLDEndDate { get; set; }
+        public DateTime DLDEndDate { get; set; }
 
         [DataMember]
-        public string DLDStartDate { get; set; }
+        public DateTime DLDStartDate { get; set; }
 
         [DataMember]
-        public string NALTERNETSMSPROVIDER { get; set; }
+        public int NALTERNETSMSPROVIDER { get; set; }
 
         [DataMember]
-        public string NAllowMultiLogin { get; set; }
+        public int NAllowMultiLogin { get; set; }
 
         [DataMember]
-        public string NAllowSingleSession { get; set; }
+        public int NAllowSingleSession { get; set; }
 
         [DataMember]
-        public string NAllowSingleSignOn { get; set; }
+        public int NAllowSingleSignOn { get; set; }
 
         [DataMember]
-        public string NNbfcClientLimit { get; set; }
+        public int NNbfcClientLimit { get; set; }
 
         [DataMember]
         public long NNbfcNetWorth { get; set; }
 
         [DataMember]
-        public string NSMSProvider { get; set; }
+        public int NSMSProvider { get; set; }
 
         [DataMember]
         public string _CHDFCepay { get; set; }

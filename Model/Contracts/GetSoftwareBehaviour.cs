@@ -242,9 +242,9 @@ namespace Model
         public string LoginUser1 { get; set; }
 
         [DataMember]
-        public string PortNumber1 { get; set; }
+        public int PortNumber1 { get; set; }
 
         [DataMember]
-        public string nSPLCLICustodian { get; set; }
+        public int nSPLCLICustodian { get; set; }
     }
 }

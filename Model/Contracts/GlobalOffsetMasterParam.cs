@@ -14,7 +14,7 @@ namespace Model
         public string CNARRATIONLINE1 { get; set; }
 
         [DataMember]
-        public double NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string CFIRSTEXCHANGE { get; set; }

@@ -41,7 +41,7 @@ namespace Model
         public int nCusaVallan { get; set; }
 
         [DataMember]
-        public int NQUANTITYGIVEN { get; set; }
+        public double NQUANTITYGIVEN { get; set; }
 
         [DataMember]
         public int NPRODUCTCODE { get; set; }

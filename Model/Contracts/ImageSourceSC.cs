@@ -11,6 +11,6 @@ namespace Model
         public int Id { get; set; }
 
         [DataMember]
-        public string ImageData { get; set; }
+        public byte[] ImageData { get; set; }
     }
 }

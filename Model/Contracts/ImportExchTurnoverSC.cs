@@ -29,7 +29,7 @@ namespace Model
         public string FILENAME { get; set; }
 
         [DataMember]
-        public string NSCRIPTFILE { get; set; }
+        public bool NSCRIPTFILE { get; set; }
 
         [DataMember]
         public string SEGPERMITTED { get; set; }

@@ -41,7 +41,7 @@ namespace Model
         public int NPrintSripSpan { get; set; }
 
         [DataMember]
-        public string NPrintTrans { get; set; }
+        public int NPrintTrans { get; set; }
 
         [DataMember]
         public int tnOnlyApproved { get; set; }

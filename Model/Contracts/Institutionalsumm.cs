@@ -53,10 +53,10 @@ namespace Model
         public string icIsincode { get; set; }
 
         [DataMember]
-        public string inProductcode { get; set; }
+        public int inProductcode { get; set; }
 
         [DataMember]
-        public string inStrikeprice { get; set; }
+        public double inStrikeprice { get; set; }
 
         [DataMember]
         public string cContpagebreak { get; set; }

@@ -8,9 +8,9 @@ namespace Model
     public class MannualBankReco
     {
         [DataMember]
-        public int NBANKRECO { get; set; }
+        public string NBANKRECO { get; set; }
 
         [DataMember]
-        public string NOLDBANKRECO { get; set; }
+        public int NOLDBANKRECO { get; set; }
     }
 }

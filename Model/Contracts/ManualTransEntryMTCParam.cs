@@ -8,10 +8,10 @@ namespace Model
     public class ManualTransEntryMTCParam
     {
         [DataMember]
-        public int NFINALRATE { get; set; }
+        public double NFINALRATE { get; set; }
 
         [DataMember]
-        public double NORIGINALFINALRATE { get; set; }
+        public int NORIGINALFINALRATE { get; set; }
 
         [DataMember]
         public string COPTIONTYPE { get; set; }

@@ -17,19 +17,19 @@ namespace Model
         public string CMODEOFTRANSFER { get; set; }
 
         [DataMember]
-        public double NCRBAL { get; set; }
+        public int NCRBAL { get; set; }
 
         [DataMember]
-        public int NAMTREQUEST { get; set; }
+        public double NAMTREQUEST { get; set; }
 
         [DataMember]
-        public string NSERVICETAX { get; set; }
+        public double NSERVICETAX { get; set; }
 
         [DataMember]
         public int NCRAPPROVEDWITHOUTADHOC { get; set; }
 
         [DataMember]
-        public string NTILLDATEBAL { get; set; }
+        public sbyte NTILLDATEBAL { get; set; }
 
         [DataMember]
         public bool lTaxable { get; set; }

@@ -26,6 +26,6 @@ namespace Model
         public string cmenupath { get; set; }
 
         [DataMember]
-        public string nAspUniqueid { get; set; }
+        public int nAspUniqueid { get; set; }
     }
 }

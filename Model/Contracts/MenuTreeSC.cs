@@ -11,10 +11,10 @@ namespace Model
         public string cmenuin { get; set; }
 
         [DataMember]
-        public string naspuniqueid { get; set; }
+        public int naspuniqueid { get; set; }
 
         [DataMember]
-        public bool crestrict { get; set; }
+        public bool? crestrict { get; set; }
 
         [DataMember]
         public string CBACKGROUND { get; set; }
@@ -41,9 +41,9 @@ namespace Model
         public string cprompt { get; set; }
 
         [DataMember]
-        public string nitemnumber { get; set; }
+        public int nitemnumber { get; set; }
 
         [DataMember]
-        public string nmenuorder { get; set; }
+        public int nmenuorder { get; set; }
     }
 }

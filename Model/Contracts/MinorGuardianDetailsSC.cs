@@ -38,7 +38,7 @@ namespace Model
         public string Cguardiantel2 { get; set; }
 
         [DataMember]
-        public int Cguardianpincode { get; set; }
+        public string Cguardianpincode { get; set; }
 
         [DataMember]
         public string Cguardianfaxno { get; set; }

@@ -32,7 +32,7 @@ namespace Model
         public double ORIGNALNFINAL_RAT1 { get; set; }
 
         [DataMember]
-        public int NTRADEABLELOT { get; set; }
+        public string NTRADEABLELOT { get; set; }
 
         [DataMember]
         public string NBROKPERCONTRACT { get; set; }
@@ -56,7 +56,7 @@ namespace Model
         public double NGENERALDENOMINATOR { get; set; }
 
         [DataMember]
-        public string NGENERALNUMERATOR { get; set; }
+        public int NGENERALNUMERATOR { get; set; }
 
         [DataMember]
         public string NSETTLEMENT { get; set; }
@@ -80,7 +80,7 @@ namespace Model
         public string CUNITOFTRADING { get; set; }
 
         [DataMember]
-        public string NBASEUNIT { get; set; }
+        public double NBASEUNIT { get; set; }
 
         [DataMember]
         public double NPRICEDENOMINATOR { get; set; }
@@ -137,10 +137,10 @@ namespace Model
         public string NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public long NSUBTRANSACTION { get; set; }
+        public string NSUBTRANSACTION { get; set; }
 
         [DataMember]
-        public int NREPLACEPRODCODE { get; set; }
+        public string NREPLACEPRODCODE { get; set; }
 
         [DataMember]
         public string CNET4 { get; set; }

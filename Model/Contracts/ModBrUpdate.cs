@@ -26,13 +26,13 @@ namespace Model
         public string nBrokPerContract { get; set; }
 
         [DataMember]
-        public string nFinalrate { get; set; }
+        public double nFinalrate { get; set; }
 
         [DataMember]
-        public string nReplaceprodcode { get; set; }
+        public int nReplaceprodcode { get; set; }
 
         [DataMember]
-        public string nSubtransaction { get; set; }
+        public long nSubtransaction { get; set; }
 
         [DataMember]
         public string nTransaction { get; set; }

@@ -38,13 +38,13 @@ namespace Model
         public double marginPercent { get; set; }
 
         [DataMember]
-        public short nAllowpoaQty { get; set; }
+        public int nAllowpoaQty { get; set; }
 
         [DataMember]
         public int nCrforsale { get; set; }
 
         [DataMember]
-        public short nStockforDelSell { get; set; }
+        public int nStockforDelSell { get; set; }
 
         [DataMember]
         public double ownOrdersAllowed { get; set; }

@@ -17,13 +17,13 @@ namespace Model
         public double NALLOWDELORDERSHORTSELLING { get; set; }
 
         [DataMember]
-        public int NALLOWEDPOAQTY { get; set; }
+        public short NALLOWEDPOAQTY { get; set; }
 
         [DataMember]
         public double NALLOWONLYSQROFFORDERS { get; set; }
 
         [DataMember]
-        public int NCOLLSTOCKFORDELIVERYSELL { get; set; }
+        public short NCOLLSTOCKFORDELIVERYSELL { get; set; }
 
         [DataMember]
         public double NDELIVERYALLOWED { get; set; }

@@ -17,6 +17,6 @@ namespace Model
         public string OPERATION { get; set; }
 
         [DataMember]
-        public string tnApplyreversemargin { get; set; }
+        public int tnApplyreversemargin { get; set; }
     }
 }

@@ -8,18 +8,18 @@ namespace Model
     public class ModNBFCtoSecuritiesGrid
     {
         [DataMember]
-        public string totalDrBalance { get; set; }
+        public sbyte totalDrBalance { get; set; }
 
         [DataMember]
-        public string NMAXIMUMALLOWED { get; set; }
+        public sbyte NMAXIMUMALLOWED { get; set; }
 
         [DataMember]
-        public string paymentRatio { get; set; }
+        public sbyte paymentRatio { get; set; }
 
         [DataMember]
-        public int limitAllowed { get; set; }
+        public string limitAllowed { get; set; }
 
         [DataMember]
-        public string limitSanctioned { get; set; }
+        public int limitSanctioned { get; set; }
     }
 }

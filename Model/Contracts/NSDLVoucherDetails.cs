@@ -29,10 +29,10 @@ namespace Model
         public string DCASHBANKDATE { get; set; }
 
         [DataMember]
-        public string DENDTRANSACTIONDATE { get; set; }
+        public DateTime DENDTRANSACTIONDATE { get; set; }
 
         [DataMember]
-        public string DSTARTTRANSACTIONDATE { get; set; }
+        public DateTime DSTARTTRANSACTIONDATE { get; set; }
 
         [DataMember]
         public decimal NJOURNALCREDIT { get; set; }

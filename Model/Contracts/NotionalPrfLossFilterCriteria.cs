@@ -104,10 +104,10 @@ namespace Model
         public string tcReportPDF { get; set; }
 
         [DataMember]
-        public string tnOnlyFailure { get; set; }
+        public int tnOnlyFailure { get; set; }
 
         [DataMember]
-        public string tnPrintbouncedContract { get; set; }
+        public int tnPrintbouncedContract { get; set; }
 
         [DataMember]
         public string EndCode { get; set; }
@@ -122,7 +122,7 @@ namespace Model
         public string StartCode { get; set; }
 
         [DataMember]
-        public string StockExchangeCode { get; set; }
+        public int StockExchangeCode { get; set; }
 
         [DataMember]
         public bool tlOnMarketRate { get; set; }

@@ -263,7 +263,7 @@ namespace Model
         public DateTime intEndDate { get; set; }
 
         [DataMember]
-        public string intStartDate { get; set; }
+        public DateTime intStartDate { get; set; }
 
         [DataMember]
         public string tcFilepath { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public double Marketrate { get; set; }
 
         [DataMember]
-        public double Quantity { get; set; }
+        public string Quantity { get; set; }
 
         [DataMember]
         public double Netrate { get; set; }
@@ -35,7 +35,7 @@ namespace Model
         public double BrokCont { get; set; }
 
         [DataMember]
-        public string nTurnMarketvalue { get; set; }
+        public double nTurnMarketvalue { get; set; }
 
         [DataMember]
         public double nExLotQuantity { get; set; }
@@ -50,7 +50,7 @@ namespace Model
         public string icOptiontype { get; set; }
 
         [DataMember]
-        public string inStrikeprice { get; set; }
+        public double inStrikeprice { get; set; }
 
         [DataMember]
         public int Subtransaction { get; set; }
@@ -68,7 +68,7 @@ namespace Model
         public string Tradenumber { get; set; }
 
         [DataMember]
-        public string Transaction { get; set; }
+        public int Transaction { get; set; }
 
         [DataMember]
         public string TurnBrok { get; set; }

@@ -20,7 +20,7 @@ namespace Model
         public bool Cwarehousingclient { get; set; }
 
         [DataMember]
-        public string Nriclient { get; set; }
+        public bool Nriclient { get; set; }
 
         [DataMember]
         public string Cspanchargecode { get; set; }

@@ -38,7 +38,7 @@ namespace Model
         public string NBUYBACKRATE { get; set; }
 
         [DataMember]
-        public string NFINBALANCE { get; set; }
+        public double NFINBALANCE { get; set; }
 
         [DataMember]
         public double NTOTALSHORTAGE { get; set; }
@@ -59,7 +59,7 @@ namespace Model
         public string CSENDSMS { get; set; }
 
         [DataMember]
-        public string NSTKAVAILABLE { get; set; }
+        public double? NSTKAVAILABLE { get; set; }
 
         [DataMember]
         public int NVALLAN { get; set; }

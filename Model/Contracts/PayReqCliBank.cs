@@ -20,7 +20,7 @@ namespace Model
         public string IFSCCode { get; set; }
 
         [DataMember]
-        public double? ReceivedAmt { get; set; }
+        public int ReceivedAmt { get; set; }
 
         [DataMember]
         public string Remark { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string BankName { get; set; }
 
         [DataMember]
-        public double ClearBalance { get; set; }
+        public double? ClearBalance { get; set; }
 
         [DataMember]
         public string ClientName { get; set; }

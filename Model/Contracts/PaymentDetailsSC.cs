@@ -56,6 +56,6 @@ namespace Model
         public string CVOUCHERNUMBER { get; set; }
 
         [DataMember]
-        public string NPHYCHEQUENO { get; set; }
+        public int NPHYCHEQUENO { get; set; }
     }
 }

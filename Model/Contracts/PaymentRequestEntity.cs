@@ -14,13 +14,13 @@ namespace Model
         public string PaymentMode { get; set; }
 
         [DataMember]
-        public int ReceivedAmt { get; set; }
+        public double? ReceivedAmt { get; set; }
 
         [DataMember]
         public string Clientcode { get; set; }
 
         [DataMember]
-        public double? ClearBalance { get; set; }
+        public double ClearBalance { get; set; }
 
         [DataMember]
         public int Token { get; set; }

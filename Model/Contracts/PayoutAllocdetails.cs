@@ -23,15 +23,15 @@ namespace Model
         public string CBENDPID { get; set; }
 
         [DataMember]
-        public string NDELQTY { get; set; }
+        public int NDELQTY { get; set; }
 
         [DataMember]
-        public string NHOLD { get; set; }
+        public int NHOLD { get; set; }
 
         [DataMember]
-        public string NINTERRETENTION { get; set; }
+        public int NINTERRETENTION { get; set; }
 
         [DataMember]
-        public string NTOBEGIVEN { get; set; }
+        public int NTOBEGIVEN { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public double NQUANTITYPASSED { get; set; }
 
         [DataMember]
-        public double NBALANCEQTY { get; set; }
+        public string NBALANCEQTY { get; set; }
 
         [DataMember]
         public int Indexvalue { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public double NCARRYFRWDQTY { get; set; }
 
         [DataMember]
-        public string NPERMISSIBLEQTY { get; set; }
+        public double NPERMISSIBLEQTY { get; set; }
 
         [DataMember]
         public double NTOTALQUANTITY { get; set; }

@@ -8,13 +8,13 @@ namespace Model
     public class PoaMarginPledgeRequestSC
     {
         [DataMember]
-        public int NENTEREDQUANTITY { get; set; }
+        public double NENTEREDQUANTITY { get; set; }
 
         [DataMember]
         public double NNEWENTEREDVALUE { get; set; }
 
         [DataMember]
-        public double NALLOWABLE { get; set; }
+        public int NALLOWABLE { get; set; }
 
         [DataMember]
         public string NMARKETRATE { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class ProductActivationDetailsSC
     {
         [DataMember]
-        public int Cproductcode { get; set; }
+        public string Cproductcode { get; set; }
 
         [DataMember]
         public string Cprodflag { get; set; }

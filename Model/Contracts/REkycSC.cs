@@ -14,7 +14,7 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NEKYCDOUCMENTNO { get; set; }
+        public int NEKYCDOUCMENTNO { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }

@@ -66,7 +66,7 @@ namespace Model
         public string Firmbank { get; set; }
 
         [DataMember]
-        public string Tokennumber { get; set; }
+        public int Tokennumber { get; set; }
 
         [DataMember]
         public int nUniqAspID { get; set; }

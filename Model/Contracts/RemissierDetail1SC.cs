@@ -20,103 +20,103 @@ namespace Model
         public string Subrok14 { get; set; }
 
         [DataMember]
-        public string Deliveryrate11 { get; set; }
+        public double Deliveryrate11 { get; set; }
 
         [DataMember]
-        public string Deliveryrate12 { get; set; }
+        public double Deliveryrate12 { get; set; }
 
         [DataMember]
-        public string Deliveryrate13 { get; set; }
+        public double Deliveryrate13 { get; set; }
 
         [DataMember]
-        public string Deliveryrate14 { get; set; }
+        public double Deliveryrate14 { get; set; }
 
         [DataMember]
-        public string Futuresrate11 { get; set; }
+        public double Futuresrate11 { get; set; }
 
         [DataMember]
-        public string Futuresrate12 { get; set; }
+        public double Futuresrate12 { get; set; }
 
         [DataMember]
-        public string Futuresrate13 { get; set; }
+        public double Futuresrate13 { get; set; }
 
         [DataMember]
-        public string Futuresrate14 { get; set; }
+        public double Futuresrate14 { get; set; }
 
         [DataMember]
-        public string Jobbingrate11 { get; set; }
+        public double Jobbingrate11 { get; set; }
 
         [DataMember]
-        public string Jobbingrate12 { get; set; }
+        public double Jobbingrate12 { get; set; }
 
         [DataMember]
-        public string Jobbingrate13 { get; set; }
+        public double Jobbingrate13 { get; set; }
 
         [DataMember]
-        public string Jobbingrate14 { get; set; }
+        public double Jobbingrate14 { get; set; }
 
         [DataMember]
-        public string Optionrate11 { get; set; }
+        public double Optionrate11 { get; set; }
 
         [DataMember]
-        public string Optionrate12 { get; set; }
+        public double Optionrate12 { get; set; }
 
         [DataMember]
-        public string Optionrate13 { get; set; }
+        public double Optionrate13 { get; set; }
 
         [DataMember]
-        public string Optionrate14 { get; set; }
+        public double Optionrate14 { get; set; }
 
         [DataMember]
         public bool IsReadOnly { get; set; }
 
         [DataMember]
-        public double OldJobbingrate1 { get; set; }
+        public string OldJobbingrate1 { get; set; }
 
         [DataMember]
-        public double OldJobbingrate2 { get; set; }
+        public string OldJobbingrate2 { get; set; }
 
         [DataMember]
-        public double OldJobbingrate3 { get; set; }
+        public string OldJobbingrate3 { get; set; }
 
         [DataMember]
-        public double OldJobbingrate4 { get; set; }
+        public string OldJobbingrate4 { get; set; }
 
         [DataMember]
-        public double OldOptionrate1 { get; set; }
+        public string OldOptionrate1 { get; set; }
 
         [DataMember]
-        public double OldOptionrate2 { get; set; }
+        public string OldOptionrate2 { get; set; }
 
         [DataMember]
-        public double OldOptionrate3 { get; set; }
+        public string OldOptionrate3 { get; set; }
 
         [DataMember]
-        public double OldOptionrate4 { get; set; }
+        public string OldOptionrate4 { get; set; }
 
         [DataMember]
-        public double OldDeliveryrate1 { get; set; }
+        public string OldDeliveryrate1 { get; set; }
 
         [DataMember]
-        public double OldDeliveryrate2 { get; set; }
+        public string OldDeliveryrate2 { get; set; }
 
         [DataMember]
-        public double OldDeliveryrate3 { get; set; }
+        public string OldDeliveryrate3 { get; set; }
 
         [DataMember]
-        public double OldDeliveryrate4 { get; set; }
+        public string OldDeliveryrate4 { get; set; }
 
         [DataMember]
-        public double OldFuturerate1 { get; set; }
+        public string OldFuturerate1 { get; set; }
 
         [DataMember]
-        public double OldFuturerate2 { get; set; }
+        public string OldFuturerate2 { get; set; }
 
         [DataMember]
-        public double OldFuturerate3 { get; set; }
+        public string OldFuturerate3 { get; set; }
 
         [DataMember]
-        public double OldFuturerate4 { get; set; }
+        public string OldFuturerate4 { get; set; }
 
         [DataMember]
         public string cClientnotes { get; set; }

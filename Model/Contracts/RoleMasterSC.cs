@@ -8,7 +8,7 @@ namespace Model
     public class RoleMasterSC
     {
         [DataMember]
-        public string ROLEFLAG { get; set; }
+        public bool ROLEFLAG { get; set; }
 
         [DataMember]
         public long NMENUINDEX { get; set; }

@@ -17,10 +17,10 @@ namespace Model
         public string c2ndNomineeProofID { get; set; }
 
         [DataMember]
-        public int n2ndNnmonineeminorflag { get; set; }
+        public string n2ndNnmonineeminorflag { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string C2ndnomineeaddress1 { get; set; }

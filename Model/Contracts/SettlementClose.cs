@@ -47,7 +47,7 @@ namespace Model
         public int CloseOutint { get; set; }
 
         [DataMember]
-        public string PAYOUT_DATE_S { get; set; }
+        public DateTime? PAYOUT_DATE_S { get; set; }
 
         [DataMember]
         public int Provisionalint { get; set; }

@@ -35,7 +35,7 @@ namespace Model
         public string PhysicalFilter { get; set; }
 
         [DataMember]
-        public string Settlement { get; set; }
+        public decimal Settlement { get; set; }
 
         [DataMember]
         public string SettlementFilter { get; set; }
@@ -65,7 +65,7 @@ namespace Model
         public int ShortageToFromExch { get; set; }
 
         [DataMember]
-        public string tdMarketdate { get; set; }
+        public DateTime tdMarketdate { get; set; }
 
         [DataMember]
         public bool tlDeductrepledge { get; set; }

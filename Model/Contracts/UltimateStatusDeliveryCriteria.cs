@@ -59,7 +59,7 @@ namespace Model
         public string FileName { get; set; }
 
         [DataMember]
-        public string IsDashBoad { get; set; }
+        public bool IsDashBoad { get; set; }
 
         [DataMember]
         public int NoOfCopies { get; set; }

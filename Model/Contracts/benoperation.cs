@@ -41,7 +41,7 @@ namespace Model
         public List<DefaultBankDetails> lcBank { get; set; }
 
         [DataMember]
-        public MarginParameterLimits tcgrdexchange { get; set; }
+        public List<MarginParameterLimits> tcgrdexchange { get; set; }
 
         [DataMember]
         public string tcseries1 { get; set; }

@@ -53,7 +53,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public string NEXCHCD { get; set; }
+        public int NEXCHCD { get; set; }
 
         [DataMember]
         public string _nexchcode { get; set; }
@@ -80,7 +80,7 @@ namespace Model
         public int NENTIRESERIES { get; set; }
 
         [DataMember]
-        public string NNSDLEDPM { get; set; }
+        public int NNSDLEDPM { get; set; }
 
         [DataMember]
         public int NREASONCODE { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class getOTRExchangeSC
     {
         [DataMember]
-        public double NOURQUANTITY { get; set; }
+        public decimal NOURQUANTITY { get; set; }
 
         [DataMember]
-        public decimal NEXCHVALUE { get; set; }
+        public double NEXCHVALUE { get; set; }
 
         [DataMember]
         public int NSTATE { get; set; }
@@ -29,7 +29,7 @@ namespace Model
         public double NMINUSVALUE { get; set; }
 
         [DataMember]
-        public string NCONTRACT { get; set; }
+        public int NCONTRACT { get; set; }
 
         [DataMember]
         public string CRECTYPE { get; set; }

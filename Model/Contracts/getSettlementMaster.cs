@@ -17,7 +17,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public decimal VALLAN { get; set; }
+        public double VALLAN { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }
@@ -89,10 +89,10 @@ namespace Model
         public string PAYOUT_DATE_F { get; set; }
 
         [DataMember]
-        public string SELECTCLDATE { get; set; }
+        public DateTime? SELECTCLDATE { get; set; }
 
         [DataMember]
-        public string SELECTOPDATE { get; set; }
+        public DateTime? SELECTOPDATE { get; set; }
 
         [DataMember]
         public string SETASDEFAULT { get; set; }

@@ -35,16 +35,16 @@ namespace Model
         public string BankcdAcNo { get; set; }
 
         [DataMember]
-        public string ClearBalance { get; set; }
+        public double? ClearBalance { get; set; }
 
         [DataMember]
-        public string LedgerBal { get; set; }
+        public double? LedgerBal { get; set; }
 
         [DataMember]
-        public string MaxPayout { get; set; }
+        public double? MaxPayout { get; set; }
 
         [DataMember]
-        public string ProductCode { get; set; }
+        public int ProductCode { get; set; }
 
         [DataMember]
         public string cIfsccode { get; set; }

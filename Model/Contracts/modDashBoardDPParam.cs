@@ -20,10 +20,10 @@ namespace Model
         public string cFinancialYear { get; set; }
 
         [DataMember]
-        public string dEndDate { get; set; }
+        public DateTime dEndDate { get; set; }
 
         [DataMember]
-        public string dStartDate { get; set; }
+        public DateTime dStartDate { get; set; }
 
         [DataMember]
         public string cBoidMultiple { get; set; }

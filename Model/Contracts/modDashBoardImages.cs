@@ -11,7 +11,7 @@ namespace Model
         public string cFileName { get; set; }
 
         [DataMember]
-        public string ImageByte { get; set; }
+        public byte[] ImageByte { get; set; }
 
         [DataMember]
         public string cClientCode { get; set; }

@@ -20,7 +20,7 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string NQUANTITYGIVEN { get; set; }
+        public double NQUANTITYGIVEN { get; set; }
 
         [DataMember]
         public string NTOKENNUMBER { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class modInstruCharges
     {
         [DataMember]
-        public DateTime dEndDate { get; set; }
+        public string dEndDate { get; set; }
 
         [DataMember]
-        public DateTime dStartDate { get; set; }
+        public string dStartDate { get; set; }
 
         [DataMember]
         public string CHARGECODE { get; set; }

@@ -44,7 +44,7 @@ namespace Model
         public DateTime dCheckerDate { get; set; }
 
         [DataMember]
-        public string dDateofReceipt { get; set; }
+        public DateTime dDateofReceipt { get; set; }
 
         [DataMember]
         public byte[] pClientImage { get; set; }

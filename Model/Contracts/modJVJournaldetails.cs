@@ -11,6 +11,6 @@ namespace Model
         public string CJVNUMBER { get; set; }
 
         [DataMember]
-        public string NSETTLEMENT { get; set; }
+        public int NSETTLEMENT { get; set; }
     }
 }

@@ -32,7 +32,7 @@ namespace Model
         public string PaymentMode { get; set; }
 
         [DataMember]
-        public string ReceivedAmt { get; set; }
+        public double ReceivedAmt { get; set; }
 
         [DataMember]
         public string cIfsccode { get; set; }

@@ -41,7 +41,7 @@ namespace Model
         public string cMSgCode { get; set; }
 
         [DataMember]
-        public string OptOption { get; set; }
+        public int OptOption { get; set; }
 
         [DataMember]
         public string cFileName { get; set; }

@@ -29,7 +29,7 @@ namespace Model
         public string CFLAG { get; set; }
 
         [DataMember]
-        public string NProdCd { get; set; }
+        public short? NProdCd { get; set; }
 
         [DataMember]
         public string CDCCODE { get; set; }
@@ -53,7 +53,7 @@ namespace Model
         public string GroupDpId { get; set; }
 
         [DataMember]
-        public string NQTY { get; set; }
+        public double? NQTY { get; set; }
 
         [DataMember]
         public string CDESC { get; set; }

@@ -8,9 +8,9 @@ namespace Model
     public class moddashBoardmarginparam
     {
         [DataMember]
-        public string dTransactiondate { get; set; }
+        public DateTime dTransactiondate { get; set; }
 
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public int tnAngleselection { get; set; }
     }
 }

@@ -32,7 +32,7 @@ namespace Model
         public string userstate { get; set; }
 
         [DataMember]
-        public string image { get; set; }
+        public byte[] image { get; set; }
 
         [DataMember]
         public string tcoptname { get; set; }

@@ -38,13 +38,13 @@ namespace Model
         public string Fibsacct { get; set; }
 
         [DataMember]
-        public string Finamt { get; set; }
+        public sbyte Finamt { get; set; }
 
         [DataMember]
-        public string Finamt1 { get; set; }
+        public sbyte Finamt1 { get; set; }
 
         [DataMember]
-        public string Finamt2 { get; set; }
+        public sbyte Finamt2 { get; set; }
 
         [DataMember]
         public int nSource { get; set; }
