@@ -11,10 +11,10 @@ namespace Model
         public DateTime DTRANDATE { get; set; }
 
         [DataMember]
-        public double NTEMPDEPOSITEEXCHANGE { get; set; }
+        public string NTEMPDEPOSITEEXCHANGE { get; set; }
 
         [DataMember]
-        public double NTEMPDEPOSITEFUND { get; set; }
+        public string NTEMPDEPOSITEFUND { get; set; }
 
         [DataMember]
         public DateTime DMARKETDATE { get; set; }
@@ -23,24 +23,24 @@ namespace Model
         public double NTOTAL1 { get; set; }
 
         [DataMember]
-        public string NDEPOSITEEXCHANGE { get; set; }
+        public double NDEPOSITEEXCHANGE { get; set; }
 
         [DataMember]
-        public string NDEPOSITEFUND { get; set; }
+        public double NDEPOSITEFUND { get; set; }
 
         [DataMember]
-        public string NBENVALUE { get; set; }
+        public double NBENVALUE { get; set; }
 
         [DataMember]
-        public string NCLRCLIENTBANKBAL { get; set; }
+        public double NCLRCLIENTBANKBAL { get; set; }
 
         [DataMember]
-        public string NTOTAL2 { get; set; }
+        public int NTOTAL2 { get; set; }
 
         [DataMember]
-        public string NTOTALCREDITOR { get; set; }
+        public int NTOTALCREDITOR { get; set; }
 
         [DataMember]
-        public string NCLRSETTLEBANKBAL { get; set; }
+        public double NCLRSETTLEBANKBAL { get; set; }
     }
 }

@@ -14,9 +14,9 @@ namespace Model
         public string Header2 { get; set; }
 
         [DataMember]
-        public int Header2Value { get; set; }
+        public string Header2Value { get; set; }
 
         [DataMember]
-        public double Healder1Value { get; set; }
+        public string Healder1Value { get; set; }
     }
 }

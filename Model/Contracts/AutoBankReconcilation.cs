@@ -11,7 +11,7 @@ namespace Model
         public double nCreditamt { get; set; }
 
         [DataMember]
-        public decimal nDebitamt { get; set; }
+        public int nDebitamt { get; set; }
 
         [DataMember]
         public double nEntrynumber { get; set; }

@@ -20,7 +20,7 @@ namespace Model
         public double nCreditamount { get; set; }
 
         [DataMember]
-        public double nDebitamount { get; set; }
+        public decimal nDebitamount { get; set; }
 
         [DataMember]
         public string transactionDate { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class BentoBendetails
     {
         [DataMember]
-        public string NSTKPICKUP { get; set; }
+        public double NSTKPICKUP { get; set; }
 
         [DataMember]
-        public string NMISMATCHQTY { get; set; }
+        public double NMISMATCHQTY { get; set; }
 
         [DataMember]
         public string CBENDPCODE { get; set; }

@@ -32,7 +32,7 @@ namespace Model
         public string CSMSMESSAGE { get; set; }
 
         [DataMember]
-        public decimal NSETTLEMENT { get; set; }
+        public double NSETTLEMENT { get; set; }
 
         [DataMember]
         public DateTime BILLDATE { get; set; }

@@ -44,6 +44,6 @@ namespace Model
         public string EXCODE { get; set; }
 
         [DataMember]
-        public string NEXCHCD { get; set; }
+        public int NEXCHCD { get; set; }
     }
 }

@@ -14,7 +14,7 @@ namespace Model
         public string DPID { get; set; }
 
         [DataMember]
-        public string ProdCd { get; set; }
+        public short? ProdCd { get; set; }
 
         [DataMember]
         public string cExchange { get; set; }

@@ -77,7 +77,7 @@ namespace Model
         public string Middlename { get; set; }
 
         [DataMember]
-        public int Pincodecor { get; set; }
+        public string Pincodecor { get; set; }
 
         [DataMember]
         public string Telphone2per { get; set; }
@@ -179,10 +179,10 @@ namespace Model
         public bool Cwarehousingclient { get; set; }
 
         [DataMember]
-        public bool Nstorenetratein4Digit { get; set; }
+        public string Nstorenetratein4Digit { get; set; }
 
         [DataMember]
-        public string CMarginclient { get; set; }
+        public bool CMarginclient { get; set; }
 
         [DataMember]
         public string CSubFamilyname { get; set; }
@@ -209,7 +209,7 @@ namespace Model
         public string Inpersonveri { get; set; }
 
         [DataMember]
-        public string Nriclient { get; set; }
+        public bool Nriclient { get; set; }
 
         [DataMember]
         public string Personverificationdate { get; set; }
@@ -236,7 +236,7 @@ namespace Model
         public string Caddressproofdescper { get; set; }
 
         [DataMember]
-        public bool Cfobrokerage { get; set; }
+        public string Cfobrokerage { get; set; }
 
         [DataMember]
         public DateTime Dateofbirth { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string OOWNCODE { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime TransactionDate { get; set; }
 
         [DataMember]
         public string CashString { get; set; }

@@ -14,13 +14,13 @@ namespace Model
         public string CEXCHCODE { get; set; }
 
         [DataMember]
-        public string DDTOFTRAN { get; set; }
+        public DateTime? DDTOFTRAN { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }
 
         [DataMember]
-        public decimal NSETTLEMENT { get; set; }
+        public string NSETTLEMENT { get; set; }
 
         [DataMember]
         public string RowState { get; set; }

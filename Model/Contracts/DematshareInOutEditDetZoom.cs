@@ -26,7 +26,7 @@ namespace Model
         public string CCLIENTNAME { get; set; }
 
         [DataMember]
-        public short? NProdCd { get; set; }
+        public string NProdCd { get; set; }
 
         [DataMember]
         public DateTime? DEXECDATE { get; set; }
@@ -74,13 +74,13 @@ namespace Model
         public string CRECDEPOSITORY { get; set; }
 
         [DataMember]
-        public DateTime? DTOFTRAN { get; set; }
+        public string DTOFTRAN { get; set; }
 
         [DataMember]
         public double? NRECQTY { get; set; }
 
         [DataMember]
-        public string NSETTLEMENT { get; set; }
+        public decimal NSETTLEMENT { get; set; }
 
         [DataMember]
         public long NTRANSACTION { get; set; }

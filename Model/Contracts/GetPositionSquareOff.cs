@@ -17,7 +17,7 @@ namespace Model
         public string IGNORECLIENT { get; set; }
 
         [DataMember]
-        public string MARKET { get; set; }
+        public int MARKET { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string NINTERNETSOFTWARE { get; set; }
 
         [DataMember]
-        public int SOLDAMT { get; set; }
+        public string SOLDAMT { get; set; }
 
         [DataMember]
         public string SYMBOL { get; set; }

@@ -20,7 +20,7 @@ namespace Model
         public string NPRODUCTSELECTION { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int? NROWNUMBER { get; set; }
 
         [DataMember]
         public bool nSelect { get; set; }

@@ -26,7 +26,7 @@ namespace Model
         public string CRECDEPOSITORY { get; set; }
 
         [DataMember]
-        public string DTRANSACTIONDATE { get; set; }
+        public DateTime? DTRANSACTIONDATE { get; set; }
 
         [DataMember]
         public string NRECQTY { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public DateTime? TransDate { get; set; }
 
         [DataMember]
-        public string SelectedBseEXchItem { get; set; }
+        public getSettlementMaster SelectedBseEXchItem { get; set; }
 
         [DataMember]
         public DateTime? Trasdt { get; set; }

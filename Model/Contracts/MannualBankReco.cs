@@ -8,9 +8,9 @@ namespace Model
     public class MannualBankReco
     {
         [DataMember]
-        public string NBANKRECO { get; set; }
+        public int NBANKRECO { get; set; }
 
         [DataMember]
-        public int NOLDBANKRECO { get; set; }
+        public string NOLDBANKRECO { get; set; }
     }
 }

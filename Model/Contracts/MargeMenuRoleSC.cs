@@ -14,6 +14,6 @@ namespace Model
         public string CYNFLAG { get; set; }
 
         [DataMember]
-        public long NROLEMENUNIQUEID { get; set; }
+        public string NROLEMENUNIQUEID { get; set; }
     }
 }

@@ -11,10 +11,10 @@ namespace Model
         public string CMENUIN { get; set; }
 
         [DataMember]
-        public bool? MENUFLAG { get; set; }
+        public bool MENUFLAG { get; set; }
 
         [DataMember]
-        public string NASPUNIQUEID { get; set; }
+        public long NASPUNIQUEID { get; set; }
 
         [DataMember]
         public string CBRLVLNAME { get; set; }

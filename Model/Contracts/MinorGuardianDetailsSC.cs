@@ -38,7 +38,7 @@ namespace Model
         public string Cguardiantel2 { get; set; }
 
         [DataMember]
-        public string Cguardianpincode { get; set; }
+        public int Cguardianpincode { get; set; }
 
         [DataMember]
         public string Cguardianfaxno { get; set; }
@@ -53,7 +53,7 @@ namespace Model
         public string Dtguardiandob { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string Cguardianpager { get; set; }

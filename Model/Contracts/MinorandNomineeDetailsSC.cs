@@ -26,7 +26,7 @@ namespace Model
         public string Cnomineestate { get; set; }
 
         [DataMember]
-        public string Nnomineepincode { get; set; }
+        public int Nnomineepincode { get; set; }
 
         [DataMember]
         public string Cnomineemobile1 { get; set; }
@@ -47,7 +47,7 @@ namespace Model
         public string Cnomineetel3 { get; set; }
 
         [DataMember]
-        public string Nnmonineeminorflag { get; set; }
+        public int Nnmonineeminorflag { get; set; }
 
         [DataMember]
         public string cNomineeProofID { get; set; }

@@ -32,7 +32,7 @@ namespace Model
         public double ORIGNALNFINAL_RAT1 { get; set; }
 
         [DataMember]
-        public string NTRADEABLELOT { get; set; }
+        public int NTRADEABLELOT { get; set; }
 
         [DataMember]
         public string NBROKPERCONTRACT { get; set; }
@@ -56,7 +56,7 @@ namespace Model
         public double NGENERALDENOMINATOR { get; set; }
 
         [DataMember]
-        public int NGENERALNUMERATOR { get; set; }
+        public string NGENERALNUMERATOR { get; set; }
 
         [DataMember]
         public string NSETTLEMENT { get; set; }
@@ -137,10 +137,10 @@ namespace Model
         public string NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string NSUBTRANSACTION { get; set; }
+        public long NSUBTRANSACTION { get; set; }
 
         [DataMember]
-        public string NREPLACEPRODCODE { get; set; }
+        public int NREPLACEPRODCODE { get; set; }
 
         [DataMember]
         public string CNET4 { get; set; }

@@ -29,10 +29,10 @@ namespace Model
         public double nFinalrate { get; set; }
 
         [DataMember]
-        public int nReplaceprodcode { get; set; }
+        public string nReplaceprodcode { get; set; }
 
         [DataMember]
-        public long nSubtransaction { get; set; }
+        public string nSubtransaction { get; set; }
 
         [DataMember]
         public string nTransaction { get; set; }

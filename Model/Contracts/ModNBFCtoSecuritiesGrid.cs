@@ -17,9 +17,9 @@ namespace Model
         public sbyte paymentRatio { get; set; }
 
         [DataMember]
-        public string limitAllowed { get; set; }
+        public int limitAllowed { get; set; }
 
         [DataMember]
-        public int limitSanctioned { get; set; }
+        public string limitSanctioned { get; set; }
     }
 }

@@ -14,7 +14,7 @@ namespace Model
         public string CSUBBROKER1 { get; set; }
 
         [DataMember]
-        public string NORDERPASSON1 { get; set; }
+        public int NORDERPASSON1 { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }

@@ -269,7 +269,7 @@ namespace Model
         public string tcFilepath { get; set; }
 
         [DataMember]
-        public string tdCommoditydate { get; set; }
+        public DateTime tdCommoditydate { get; set; }
 
         [DataMember]
         public DateTime tdPoadate { get; set; }

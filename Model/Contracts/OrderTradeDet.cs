@@ -11,7 +11,7 @@ namespace Model
         public double Marketrate { get; set; }
 
         [DataMember]
-        public string Quantity { get; set; }
+        public double Quantity { get; set; }
 
         [DataMember]
         public double Netrate { get; set; }
@@ -35,7 +35,7 @@ namespace Model
         public double BrokCont { get; set; }
 
         [DataMember]
-        public double nTurnMarketvalue { get; set; }
+        public string nTurnMarketvalue { get; set; }
 
         [DataMember]
         public double nExLotQuantity { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class POAPayinGridEntity
     {
         [DataMember]
-        public double NSTKPICKUP { get; set; }
+        public double? NSTKPICKUP { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }
@@ -59,7 +59,7 @@ namespace Model
         public string CSENDSMS { get; set; }
 
         [DataMember]
-        public double? NSTKAVAILABLE { get; set; }
+        public string NSTKAVAILABLE { get; set; }
 
         [DataMember]
         public int NVALLAN { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class POAtoNBFCSC
     {
         [DataMember]
-        public string NSTKPICKUP { get; set; }
+        public int NSTKPICKUP { get; set; }
 
         [DataMember]
-        public string NTOBEHOLD { get; set; }
+        public int NTOBEHOLD { get; set; }
 
         [DataMember]
         public string CCLIENTNAME { get; set; }
@@ -38,10 +38,10 @@ namespace Model
         public string CVALLAN { get; set; }
 
         [DataMember]
-        public int NCURRENTSTOCK { get; set; }
+        public string NCURRENTSTOCK { get; set; }
 
         [DataMember]
-        public int NPOAQTY { get; set; }
+        public string NPOAQTY { get; set; }
 
         [DataMember]
         public DateTime OP_DATE { get; set; }

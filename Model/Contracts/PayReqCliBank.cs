@@ -32,7 +32,7 @@ namespace Model
         public string BankName { get; set; }
 
         [DataMember]
-        public double? ClearBalance { get; set; }
+        public double ClearBalance { get; set; }
 
         [DataMember]
         public string ClientName { get; set; }

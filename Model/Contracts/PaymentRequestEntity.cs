@@ -20,7 +20,7 @@ namespace Model
         public string Clientcode { get; set; }
 
         [DataMember]
-        public double ClearBalance { get; set; }
+        public double? ClearBalance { get; set; }
 
         [DataMember]
         public int Token { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class PledgeReqDetails
     {
         [DataMember]
-        public double NQUANTITYPASSED { get; set; }
+        public string NQUANTITYPASSED { get; set; }
 
         [DataMember]
-        public string NBALANCEQTY { get; set; }
+        public double NBALANCEQTY { get; set; }
 
         [DataMember]
         public int Indexvalue { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public double NCARRYFRWDQTY { get; set; }
 
         [DataMember]
-        public double NPERMISSIBLEQTY { get; set; }
+        public string NPERMISSIBLEQTY { get; set; }
 
         [DataMember]
         public double NTOTALQUANTITY { get; set; }

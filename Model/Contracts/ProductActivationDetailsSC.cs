@@ -8,7 +8,7 @@ namespace Model
     public class ProductActivationDetailsSC
     {
         [DataMember]
-        public string Cproductcode { get; set; }
+        public int Cproductcode { get; set; }
 
         [DataMember]
         public string Cprodflag { get; set; }

@@ -44,16 +44,16 @@ namespace Model
         public double Futuresrate14 { get; set; }
 
         [DataMember]
-        public double Jobbingrate11 { get; set; }
+        public string Jobbingrate11 { get; set; }
 
         [DataMember]
-        public double Jobbingrate12 { get; set; }
+        public string Jobbingrate12 { get; set; }
 
         [DataMember]
-        public double Jobbingrate13 { get; set; }
+        public string Jobbingrate13 { get; set; }
 
         [DataMember]
-        public double Jobbingrate14 { get; set; }
+        public string Jobbingrate14 { get; set; }
 
         [DataMember]
         public double Optionrate11 { get; set; }
@@ -71,52 +71,52 @@ namespace Model
         public bool IsReadOnly { get; set; }
 
         [DataMember]
-        public string OldJobbingrate1 { get; set; }
+        public double OldJobbingrate1 { get; set; }
 
         [DataMember]
-        public string OldJobbingrate2 { get; set; }
+        public double OldJobbingrate2 { get; set; }
 
         [DataMember]
-        public string OldJobbingrate3 { get; set; }
+        public double OldJobbingrate3 { get; set; }
 
         [DataMember]
-        public string OldJobbingrate4 { get; set; }
+        public double OldJobbingrate4 { get; set; }
 
         [DataMember]
-        public string OldOptionrate1 { get; set; }
+        public double OldOptionrate1 { get; set; }
 
         [DataMember]
-        public string OldOptionrate2 { get; set; }
+        public double OldOptionrate2 { get; set; }
 
         [DataMember]
-        public string OldOptionrate3 { get; set; }
+        public double OldOptionrate3 { get; set; }
 
         [DataMember]
-        public string OldOptionrate4 { get; set; }
+        public double OldOptionrate4 { get; set; }
 
         [DataMember]
-        public string OldDeliveryrate1 { get; set; }
+        public double OldDeliveryrate1 { get; set; }
 
         [DataMember]
-        public string OldDeliveryrate2 { get; set; }
+        public double OldDeliveryrate2 { get; set; }
 
         [DataMember]
-        public string OldDeliveryrate3 { get; set; }
+        public double OldDeliveryrate3 { get; set; }
 
         [DataMember]
-        public string OldDeliveryrate4 { get; set; }
+        public double OldDeliveryrate4 { get; set; }
 
         [DataMember]
-        public string OldFuturerate1 { get; set; }
+        public double OldFuturerate1 { get; set; }
 
         [DataMember]
-        public string OldFuturerate2 { get; set; }
+        public double OldFuturerate2 { get; set; }
 
         [DataMember]
-        public string OldFuturerate3 { get; set; }
+        public double OldFuturerate3 { get; set; }
 
         [DataMember]
-        public string OldFuturerate4 { get; set; }
+        public double OldFuturerate4 { get; set; }
 
         [DataMember]
         public string cClientnotes { get; set; }

@@ -14,6 +14,6 @@ namespace Model
         public long NMENUINDEX { get; set; }
 
         [DataMember]
-        public string NROLEINDEX { get; set; }
+        public long NROLEINDEX { get; set; }
     }
 }

@@ -29,7 +29,7 @@ namespace Model
         public string ChkDlvry { get; set; }
 
         [DataMember]
-        public getSettlementMaster SelectedBseEXchItem { get; set; }
+        public string SelectedBseEXchItem { get; set; }
 
         [DataMember]
         public string CName { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string c2ndNomineeProofID { get; set; }
 
         [DataMember]
-        public string n2ndNnmonineeminorflag { get; set; }
+        public int n2ndNnmonineeminorflag { get; set; }
 
         [DataMember]
         public bool IsEnable { get; set; }

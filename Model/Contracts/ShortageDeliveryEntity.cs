@@ -35,7 +35,7 @@ namespace Model
         public string PhysicalFilter { get; set; }
 
         [DataMember]
-        public decimal Settlement { get; set; }
+        public string Settlement { get; set; }
 
         [DataMember]
         public string SettlementFilter { get; set; }

@@ -47,7 +47,7 @@ namespace Model
         public string c3rdgudiantel3 { get; set; }
 
         [DataMember]
-        public string C3rdguardianpincode { get; set; }
+        public int C3rdguardianpincode { get; set; }
 
         [DataMember]
         public string C3rdguardianprefix { get; set; }

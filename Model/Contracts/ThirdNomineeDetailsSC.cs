@@ -14,7 +14,7 @@ namespace Model
         public string c3rdNomineeProofID { get; set; }
 
         [DataMember]
-        public string n3rdNnmonineeminorflag { get; set; }
+        public int n3rdNnmonineeminorflag { get; set; }
 
         [DataMember]
         public string C3rdnomineeaddress1 { get; set; }

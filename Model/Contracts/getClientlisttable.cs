@@ -62,7 +62,7 @@ namespace Model
         public string CTERMCODE { get; set; }
 
         [DataMember]
-        public double? nPurchaseRate { get; set; }
+        public double nPurchaseRate { get; set; }
 
         [DataMember]
         public string CSEGMENT { get; set; }
@@ -83,7 +83,7 @@ namespace Model
         public string cOnlyLedgerBalance { get; set; }
 
         [DataMember]
-        public double? nCutOffRate { get; set; }
+        public double nCutOffRate { get; set; }
 
         [DataMember]
         public string CINTERNALCODE { get; set; }

@@ -53,7 +53,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public int NEXCHCD { get; set; }
+        public string NEXCHCD { get; set; }
 
         [DataMember]
         public string _nexchcode { get; set; }

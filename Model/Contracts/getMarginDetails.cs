@@ -11,7 +11,7 @@ namespace Model
         public string ISINCODE { get; set; }
 
         [DataMember]
-        public string ADDMARGINPERCENT { get; set; }
+        public int ADDMARGINPERCENT { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class getOTRExchangeSC
     {
         [DataMember]
-        public decimal NOURQUANTITY { get; set; }
+        public double NOURQUANTITY { get; set; }
 
         [DataMember]
         public double NEXCHVALUE { get; set; }
@@ -29,7 +29,7 @@ namespace Model
         public double NMINUSVALUE { get; set; }
 
         [DataMember]
-        public int NCONTRACT { get; set; }
+        public string NCONTRACT { get; set; }
 
         [DataMember]
         public string CRECTYPE { get; set; }

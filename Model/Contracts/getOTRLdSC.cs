@@ -20,7 +20,7 @@ namespace Model
         public string CSYMBOL { get; set; }
 
         [DataMember]
-        public string NCONTRACT { get; set; }
+        public int NCONTRACT { get; set; }
 
         [DataMember]
         public double NTOTALVLAUE { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public double VALLAN { get; set; }
+        public decimal VALLAN { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string GROUPNAME { get; set; }
 
         [DataMember]
-        public DateTime OP_DATE { get; set; }
+        public DateTime? OP_DATE { get; set; }
 
         [DataMember]
         public string SEGMENTPERMITTED { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class modChqRetDetailsparam
     {
         [DataMember]
-        public DateTime FromDate { get; set; }
+        public DateTime? FromDate { get; set; }
 
         [DataMember]
-        public DateTime? ToDate { get; set; }
+        public DateTime ToDate { get; set; }
 
         [DataMember]
         public bool CheckedValue { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class modCstdlTrdPOAReq
     {
         [DataMember]
-        public double? nStkpickup { get; set; }
+        public double nStkpickup { get; set; }
 
         [DataMember]
         public string cClientcode { get; set; }
@@ -17,7 +17,7 @@ namespace Model
         public double nLedgerBalance { get; set; }
 
         [DataMember]
-        public double nBidRate { get; set; }
+        public double? nBidRate { get; set; }
 
         [DataMember]
         public string cCategory { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public double nStockValue { get; set; }
 
         [DataMember]
-        public string nStkavailable { get; set; }
+        public double? nStkavailable { get; set; }
 
         [DataMember]
         public string cScripname { get; set; }

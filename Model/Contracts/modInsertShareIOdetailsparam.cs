@@ -26,7 +26,7 @@ namespace Model
         public string BrokName2 { get; set; }
 
         [DataMember]
-        public string SelectedBseEXchItem { get; set; }
+        public getSettlementMaster SelectedBseEXchItem { get; set; }
 
         [DataMember]
         public string TransType { get; set; }
@@ -53,7 +53,7 @@ namespace Model
         public double? Qty { get; set; }
 
         [DataMember]
-        public double? Qty2 { get; set; }
+        public int Qty2 { get; set; }
 
         [DataMember]
         public string ThirdCode { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class modInstruCharges
     {
         [DataMember]
-        public string dEndDate { get; set; }
+        public DateTime dEndDate { get; set; }
 
         [DataMember]
-        public string dStartDate { get; set; }
+        public DateTime dStartDate { get; set; }
 
         [DataMember]
         public string CHARGECODE { get; set; }

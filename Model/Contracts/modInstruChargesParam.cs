@@ -17,10 +17,10 @@ namespace Model
         public string cIntstrumentType { get; set; }
 
         [DataMember]
-        public DateTime dEndDate { get; set; }
+        public string dEndDate { get; set; }
 
         [DataMember]
-        public DateTime dStartDate { get; set; }
+        public string dStartDate { get; set; }
 
         [DataMember]
         public string nPercentage { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class modPledgeRequestparam
     {
         [DataMember]
-        public int? tnPledgeSerialno { get; set; }
+        public int tnPledgeSerialno { get; set; }
 
         [DataMember]
         public string FormType { get; set; }

@@ -29,7 +29,7 @@ namespace Model
         public string CFLAG { get; set; }
 
         [DataMember]
-        public short? NProdCd { get; set; }
+        public string NProdCd { get; set; }
 
         [DataMember]
         public string CDCCODE { get; set; }
