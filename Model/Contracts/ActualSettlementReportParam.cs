@@ -5,42 +5,114 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class ActualSettlementReportParam
+    public class ActualSettlementReportParam : ModelBase<ActualSettlementReportParam>
     {
-        [DataMember]
-        public DateTime DTRANDATE { get; set; }
+        private DateTime m_DTRANDATE;
 
         [DataMember]
-        public string NTEMPDEPOSITEEXCHANGE { get; set; }
+        public DateTime DTRANDATE
+        {
+            get { return m_DTRANDATE; }
+            set { SetValue(ref m_DTRANDATE, value, "DTRANDATE"); }
+        }
+
+        private double m_NTEMPDEPOSITEEXCHANGE;
 
         [DataMember]
-        public string NTEMPDEPOSITEFUND { get; set; }
+        public double NTEMPDEPOSITEEXCHANGE
+        {
+            get { return m_NTEMPDEPOSITEEXCHANGE; }
+            set { SetValue(ref m_NTEMPDEPOSITEEXCHANGE, value, "NTEMPDEPOSITEEXCHANGE"); }
+        }
+
+        private double m_NTEMPDEPOSITEFUND;
 
         [DataMember]
-        public DateTime DMARKETDATE { get; set; }
+        public double NTEMPDEPOSITEFUND
+        {
+            get { return m_NTEMPDEPOSITEFUND; }
+            set { SetValue(ref m_NTEMPDEPOSITEFUND, value, "NTEMPDEPOSITEFUND"); }
+        }
+
+        private DateTime m_DMARKETDATE;
 
         [DataMember]
-        public double NTOTAL1 { get; set; }
+        public DateTime DMARKETDATE
+        {
+            get { return m_DMARKETDATE; }
+            set { SetValue(ref m_DMARKETDATE, value, "DMARKETDATE"); }
+        }
+
+        private double m_NTOTAL1;
 
         [DataMember]
-        public double NDEPOSITEEXCHANGE { get; set; }
+        public double NTOTAL1
+        {
+            get { return m_NTOTAL1; }
+            set { SetValue(ref m_NTOTAL1, value, "NTOTAL1"); }
+        }
+
+        private double m_NDEPOSITEEXCHANGE;
 
         [DataMember]
-        public double NDEPOSITEFUND { get; set; }
+        public double NDEPOSITEEXCHANGE
+        {
+            get { return m_NDEPOSITEEXCHANGE; }
+            set { SetValue(ref m_NDEPOSITEEXCHANGE, value, "NDEPOSITEEXCHANGE"); }
+        }
+
+        private double m_NDEPOSITEFUND;
 
         [DataMember]
-        public double NBENVALUE { get; set; }
+        public double NDEPOSITEFUND
+        {
+            get { return m_NDEPOSITEFUND; }
+            set { SetValue(ref m_NDEPOSITEFUND, value, "NDEPOSITEFUND"); }
+        }
+
+        private string m_NBENVALUE;
 
         [DataMember]
-        public double NCLRCLIENTBANKBAL { get; set; }
+        public string NBENVALUE
+        {
+            get { return m_NBENVALUE; }
+            set { SetValue(ref m_NBENVALUE, value, "NBENVALUE"); }
+        }
+
+        private string m_NCLRCLIENTBANKBAL;
 
         [DataMember]
-        public int NTOTAL2 { get; set; }
+        public string NCLRCLIENTBANKBAL
+        {
+            get { return m_NCLRCLIENTBANKBAL; }
+            set { SetValue(ref m_NCLRCLIENTBANKBAL, value, "NCLRCLIENTBANKBAL"); }
+        }
+
+        private int m_NTOTAL2;
 
         [DataMember]
-        public int NTOTALCREDITOR { get; set; }
+        public int NTOTAL2
+        {
+            get { return m_NTOTAL2; }
+            set { SetValue(ref m_NTOTAL2, value, "NTOTAL2"); }
+        }
+
+        private string m_NTOTALCREDITOR;
 
         [DataMember]
-        public double NCLRSETTLEBANKBAL { get; set; }
+        public string NTOTALCREDITOR
+        {
+            get { return m_NTOTALCREDITOR; }
+            set { SetValue(ref m_NTOTALCREDITOR, value, "NTOTALCREDITOR"); }
+        }
+
+        private string m_NCLRSETTLEBANKBAL;
+
+        [DataMember]
+        public string NCLRSETTLEBANKBAL
+        {
+            get { return m_NCLRSETTLEBANKBAL; }
+            set { SetValue(ref m_NCLRSETTLEBANKBAL, value, "NCLRSETTLEBANKBAL"); }
+        }
     }
 }

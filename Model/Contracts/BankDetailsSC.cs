@@ -60,5 +60,11 @@ namespace Model
 
         [DataMember]
         public string Cifsccode { get; set; }
+
+        [DataMember]
+        public string Cdelbankflag { get; set; }
+
+        [DataMember]
+        public string PageStatus { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class BenToClientSC
     {
         [DataMember]
-        public double PERMITQTY { get; set; }
+        public double? PERMITQTY { get; set; }
 
         [DataMember]
         public double PERMITQTYORIG { get; set; }

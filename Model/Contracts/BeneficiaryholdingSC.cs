@@ -28,5 +28,8 @@ namespace Model
 
         [DataMember]
         public decimal NMARKETVALUE { get; set; }
+
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
     }
 }

@@ -23,7 +23,7 @@ namespace Model
         public string BookType { get; set; }
 
         [DataMember]
-        public double Settlement { get; set; }
+        public decimal Settlement { get; set; }
 
         [DataMember]
         public string GroupCode { get; set; }
@@ -261,5 +261,11 @@ namespace Model
 
         [DataMember]
         public string WAPOPERATION { get; set; }
+
+        [DataMember]
+        public string IntradayzeroEnable { get; set; }
+
+        [DataMember]
+        public string ToSettleIn { get; set; }
     }
 }

@@ -45,5 +45,8 @@ namespace Model
 
         [DataMember]
         public int NEXCHCD { get; set; }
+
+        [DataMember]
+        public string BOOKTYPEBROK { get; set; }
     }
 }

@@ -5,27 +5,69 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class BranchHoldDetails
+    public class BranchHoldDetails : ModelBase<BranchHoldDetails>
     {
-        [DataMember]
-        public int UGrowhandle { get; set; }
+        private int m_UGrowhandle;
 
         [DataMember]
-        public bool Hold { get; set; }
+        public int UGrowhandle
+        {
+            get { return m_UGrowhandle; }
+            set { SetValue(ref m_UGrowhandle, value, "UGrowhandle"); }
+        }
+
+        private bool m_Hold;
 
         [DataMember]
-        public int nHold { get; set; }
+        public bool Hold
+        {
+            get { return m_Hold; }
+            set { SetValue(ref m_Hold, value, "Hold"); }
+        }
+
+        private int m_nHold;
 
         [DataMember]
-        public string cBranchcode { get; set; }
+        public int nHold
+        {
+            get { return m_nHold; }
+            set { SetValue(ref m_nHold, value, "nHold"); }
+        }
+
+        private string m_cBranchcode;
 
         [DataMember]
-        public int nClear { get; set; }
+        public string cBranchcode
+        {
+            get { return m_cBranchcode; }
+            set { SetValue(ref m_cBranchcode, value, "cBranchcode"); }
+        }
+
+        private int m_nClear;
 
         [DataMember]
-        public bool Clear { get; set; }
+        public int nClear
+        {
+            get { return m_nClear; }
+            set { SetValue(ref m_nClear, value, "nClear"); }
+        }
+
+        private bool m_Clear;
 
         [DataMember]
-        public string cBranchname { get; set; }
+        public bool Clear
+        {
+            get { return m_Clear; }
+            set { SetValue(ref m_Clear, value, "Clear"); }
+        }
+
+        private string m_cBranchname;
+
+        [DataMember]
+        public string cBranchname
+        {
+            get { return m_cBranchname; }
+            set { SetValue(ref m_cBranchname, value, "cBranchname"); }
+        }
     }
 }

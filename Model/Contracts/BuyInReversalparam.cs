@@ -5,27 +5,69 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class BuyInReversalparam
+    public class BuyInReversalparam : ModelBase<BuyInReversalparam>
     {
-        [DataMember]
-        public int tnDratleastavg { get; set; }
+        private int m_tnDratleastavg;
 
         [DataMember]
-        public int tnInterexchangebuy { get; set; }
+        public int tnDratleastavg
+        {
+            get { return m_tnDratleastavg; }
+            set { SetValue(ref m_tnDratleastavg, value, "tnDratleastavg"); }
+        }
+
+        private int m_tnInterexchangebuy;
 
         [DataMember]
-        public int tnReversalTime { get; set; }
+        public int tnInterexchangebuy
+        {
+            get { return m_tnInterexchangebuy; }
+            set { SetValue(ref m_tnInterexchangebuy, value, "tnInterexchangebuy"); }
+        }
+
+        private int m_tnReversalTime;
 
         [DataMember]
-        public string tcEndTime { get; set; }
+        public int tnReversalTime
+        {
+            get { return m_tnReversalTime; }
+            set { SetValue(ref m_tnReversalTime, value, "tnReversalTime"); }
+        }
+
+        private string m_tcEndTime;
 
         [DataMember]
-        public string tcStartTime { get; set; }
+        public string tcEndTime
+        {
+            get { return m_tcEndTime; }
+            set { SetValue(ref m_tcEndTime, value, "tcEndTime"); }
+        }
+
+        private string m_tcStartTime;
 
         [DataMember]
-        public DateTime tdReversaldate { get; set; }
+        public string tcStartTime
+        {
+            get { return m_tcStartTime; }
+            set { SetValue(ref m_tcStartTime, value, "tcStartTime"); }
+        }
+
+        private DateTime m_tdReversaldate;
 
         [DataMember]
-        public DateTime tdTransactiondate { get; set; }
+        public DateTime tdReversaldate
+        {
+            get { return m_tdReversaldate; }
+            set { SetValue(ref m_tdReversaldate, value, "tdReversaldate"); }
+        }
+
+        private DateTime m_tdTransactiondate;
+
+        [DataMember]
+        public DateTime tdTransactiondate
+        {
+            get { return m_tdTransactiondate; }
+            set { SetValue(ref m_tdTransactiondate, value, "tdTransactiondate"); }
+        }
     }
 }

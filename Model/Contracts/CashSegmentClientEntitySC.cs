@@ -5,39 +5,105 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class CashSegmentClientEntitySC
+    public class CashSegmentClientEntitySC : ModelBase<CashSegmentClientEntitySC>
     {
-        [DataMember]
-        public int AngleSelection { get; set; }
+        private int m_AngleSelection;
 
         [DataMember]
-        public string OOWNCODE { get; set; }
+        public int AngleSelection
+        {
+            get { return m_AngleSelection; }
+            set { SetValue(ref m_AngleSelection, value, "AngleSelection"); }
+        }
+
+        private string m_OOWNCODE;
 
         [DataMember]
-        public string ReportType { get; set; }
+        public string OOWNCODE
+        {
+            get { return m_OOWNCODE; }
+            set { SetValue(ref m_OOWNCODE, value, "OOWNCODE"); }
+        }
+
+        private string m_ReportType;
 
         [DataMember]
-        public DateTime EndDate { get; set; }
+        public string ReportType
+        {
+            get { return m_ReportType; }
+            set { SetValue(ref m_ReportType, value, "ReportType"); }
+        }
+
+        private DateTime m_EndDate;
 
         [DataMember]
-        public DateTime StartDate { get; set; }
+        public DateTime EndDate
+        {
+            get { return m_EndDate; }
+            set { SetValue(ref m_EndDate, value, "EndDate"); }
+        }
+
+        private DateTime m_StartDate;
 
         [DataMember]
-        public string BrCode { get; set; }
+        public DateTime StartDate
+        {
+            get { return m_StartDate; }
+            set { SetValue(ref m_StartDate, value, "StartDate"); }
+        }
+
+        private string m_BrCode;
 
         [DataMember]
-        public string CTERMCODE { get; set; }
+        public string BrCode
+        {
+            get { return m_BrCode; }
+            set { SetValue(ref m_BrCode, value, "BrCode"); }
+        }
+
+        private string m_CTERMCODE;
 
         [DataMember]
-        public int EntireAccounts { get; set; }
+        public string CTERMCODE
+        {
+            get { return m_CTERMCODE; }
+            set { SetValue(ref m_CTERMCODE, value, "CTERMCODE"); }
+        }
+
+        private int m_EntireAccounts;
 
         [DataMember]
-        public string FileName { get; set; }
+        public int EntireAccounts
+        {
+            get { return m_EntireAccounts; }
+            set { SetValue(ref m_EntireAccounts, value, "EntireAccounts"); }
+        }
+
+        private string m_FileName;
 
         [DataMember]
-        public DateTime MktDate { get; set; }
+        public string FileName
+        {
+            get { return m_FileName; }
+            set { SetValue(ref m_FileName, value, "FileName"); }
+        }
+
+        private DateTime m_MktDate;
 
         [DataMember]
-        public int ProductCode { get; set; }
+        public DateTime MktDate
+        {
+            get { return m_MktDate; }
+            set { SetValue(ref m_MktDate, value, "MktDate"); }
+        }
+
+        private int m_ProductCode;
+
+        [DataMember]
+        public int ProductCode
+        {
+            get { return m_ProductCode; }
+            set { SetValue(ref m_ProductCode, value, "ProductCode"); }
+        }
     }
 }

@@ -377,10 +377,10 @@ namespace Model
         public DateTime idNomineeDateofBirth { get; set; }
 
         [DataMember]
-        public int in2ndGuardPincode { get; set; }
+        public string in2ndGuardPincode { get; set; }
 
         [DataMember]
-        public string in2ndNomineeMinorFlag { get; set; }
+        public int in2ndNomineeMinorFlag { get; set; }
 
         [DataMember]
         public string in2ndNomineePincode { get; set; }
@@ -389,10 +389,10 @@ namespace Model
         public string in2ndNomineeshareper { get; set; }
 
         [DataMember]
-        public string in3rdGuardPincode { get; set; }
+        public int in3rdGuardPincode { get; set; }
 
         [DataMember]
-        public string in3rdNomineeMinorFlag { get; set; }
+        public int in3rdNomineeMinorFlag { get; set; }
 
         [DataMember]
         public string in3rdNomineePincode { get; set; }
@@ -401,13 +401,13 @@ namespace Model
         public string in3rdNomineeshareper { get; set; }
 
         [DataMember]
-        public string inGuardPincode { get; set; }
+        public int inGuardPincode { get; set; }
 
         [DataMember]
-        public string inNomineeMinorFlag { get; set; }
+        public int inNomineeMinorFlag { get; set; }
 
         [DataMember]
-        public string inNomineePincode { get; set; }
+        public int inNomineePincode { get; set; }
 
         [DataMember]
         public string inNomineeshareper { get; set; }

@@ -15,5 +15,20 @@ namespace Model
 
         [DataMember]
         public string Branchcode { get; set; }
+
+        [DataMember]
+        public string Csubrok11 { get; set; }
+
+        [DataMember]
+        public string Csubrok12 { get; set; }
+
+        [DataMember]
+        public string IsReadOnly { get; set; }
+
+        [DataMember]
+        public string Subrok13 { get; set; }
+
+        [DataMember]
+        public string Subrok14 { get; set; }
     }
 }

@@ -27,5 +27,11 @@ namespace Model
 
         [DataMember]
         public string dNormClients { get; set; }
+
+        [DataMember]
+        public string cClientCode { get; set; }
+
+        [DataMember]
+        public string dClientMargin { get; set; }
     }
 }

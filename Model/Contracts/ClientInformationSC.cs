@@ -77,7 +77,7 @@ namespace Model
         public string Middlename { get; set; }
 
         [DataMember]
-        public string Pincodecor { get; set; }
+        public int Pincodecor { get; set; }
 
         [DataMember]
         public string Telphone2per { get; set; }

@@ -81,5 +81,41 @@ namespace Model
 
         [DataMember]
         public string nSebi10000retain { get; set; }
+
+        [DataMember]
+        public string CBRANCHNAME { get; set; }
+
+        [DataMember]
+        public string CFAMILYCODE { get; set; }
+
+        [DataMember]
+        public string CINTRODUCER { get; set; }
+
+        [DataMember]
+        public string CRELATIONSHIPCODE { get; set; }
+
+        [DataMember]
+        public string CROCODE { get; set; }
+
+        [DataMember]
+        public string CRONAME { get; set; }
+
+        [DataMember]
+        public string CSUBFAMILY { get; set; }
+
+        [DataMember]
+        public string CTEAMLEADER { get; set; }
+
+        [DataMember]
+        public string CTERMCODE { get; set; }
+
+        [DataMember]
+        public string CZOCODE { get; set; }
+
+        [DataMember]
+        public string CZONAME { get; set; }
+
+        [DataMember]
+        public string NCURRENTBALANCE { get; set; }
     }
 }

@@ -7,5 +7,19 @@ namespace Model
     [DataContract]
     public class ClientMasterImportList
     {
+        [DataMember]
+        public string ClientCode { get; set; }
+
+        [DataMember]
+        public string ClientName { get; set; }
+
+        [DataMember]
+        public string Reason { get; set; }
+
+        [DataMember]
+        public string Result { get; set; }
+
+        [DataMember]
+        public string TableName { get; set; }
     }
 }

@@ -5,60 +5,168 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class ClientSpanMarginCriteria
+    public class ClientSpanMarginCriteria : ModelBase<ClientSpanMarginCriteria>
     {
-        [DataMember]
-        public string OOWNCODE { get; set; }
+        private string m_OOWNCODE;
 
         [DataMember]
-        public string FIBSACCT { get; set; }
+        public string OOWNCODE
+        {
+            get { return m_OOWNCODE; }
+            set { SetValue(ref m_OOWNCODE, value, "OOWNCODE"); }
+        }
+
+        private string m_FIBSACCT;
 
         [DataMember]
-        public DateTime TransactionDate { get; set; }
+        public string FIBSACCT
+        {
+            get { return m_FIBSACCT; }
+            set { SetValue(ref m_FIBSACCT, value, "FIBSACCT"); }
+        }
+
+        private DateTime m_TransactionDate;
 
         [DataMember]
-        public string _OOWNCODE { get; set; }
+        public DateTime TransactionDate
+        {
+            get { return m_TransactionDate; }
+            set { SetValue(ref m_TransactionDate, value, "TransactionDate"); }
+        }
+
+        private string m__OOWNCODE;
 
         [DataMember]
-        public int ClientAngleSelection { get; set; }
+        public string _OOWNCODE
+        {
+            get { return m__OOWNCODE; }
+            set { SetValue(ref m__OOWNCODE, value, "_OOWNCODE"); }
+        }
+
+        private int m_ClientAngleSelection;
 
         [DataMember]
-        public int PageSkipPerClient { get; set; }
+        public int ClientAngleSelection
+        {
+            get { return m_ClientAngleSelection; }
+            set { SetValue(ref m_ClientAngleSelection, value, "ClientAngleSelection"); }
+        }
+
+        private int m_PageSkipPerClient;
 
         [DataMember]
-        public FormTypeName FormType { get; set; }
+        public int PageSkipPerClient
+        {
+            get { return m_PageSkipPerClient; }
+            set { SetValue(ref m_PageSkipPerClient, value, "PageSkipPerClient"); }
+        }
+
+        private FormTypeName m_FormType;
 
         [DataMember]
-        public int AngleSelection { get; set; }
+        public FormTypeName FormType
+        {
+            get { return m_FormType; }
+            set { SetValue(ref m_FormType, value, "FormType"); }
+        }
+
+        private int m_AngleSelection;
 
         [DataMember]
-        public int EntireAccounts { get; set; }
+        public int AngleSelection
+        {
+            get { return m_AngleSelection; }
+            set { SetValue(ref m_AngleSelection, value, "AngleSelection"); }
+        }
+
+        private int m_EntireAccounts;
 
         [DataMember]
-        public string FileName { get; set; }
+        public int EntireAccounts
+        {
+            get { return m_EntireAccounts; }
+            set { SetValue(ref m_EntireAccounts, value, "EntireAccounts"); }
+        }
+
+        private string m_FileName;
 
         [DataMember]
-        public string ReportType { get; set; }
+        public string FileName
+        {
+            get { return m_FileName; }
+            set { SetValue(ref m_FileName, value, "FileName"); }
+        }
+
+        private string m_ReportType;
 
         [DataMember]
-        public string ClientListFilter { get; set; }
+        public string ReportType
+        {
+            get { return m_ReportType; }
+            set { SetValue(ref m_ReportType, value, "ReportType"); }
+        }
+
+        private string m_ClientListFilter;
 
         [DataMember]
-        public DateTime FinDate { get; set; }
+        public string ClientListFilter
+        {
+            get { return m_ClientListFilter; }
+            set { SetValue(ref m_ClientListFilter, value, "ClientListFilter"); }
+        }
+
+        private DateTime m_FinDate;
 
         [DataMember]
-        public int NoOfCopies { get; set; }
+        public DateTime FinDate
+        {
+            get { return m_FinDate; }
+            set { SetValue(ref m_FinDate, value, "FinDate"); }
+        }
+
+        private int m_NoOfCopies;
 
         [DataMember]
-        public string tcEndclientcode { get; set; }
+        public int NoOfCopies
+        {
+            get { return m_NoOfCopies; }
+            set { SetValue(ref m_NoOfCopies, value, "NoOfCopies"); }
+        }
+
+        private string m_tcEndclientcode;
 
         [DataMember]
-        public string tcEndclientname { get; set; }
+        public string tcEndclientcode
+        {
+            get { return m_tcEndclientcode; }
+            set { SetValue(ref m_tcEndclientcode, value, "tcEndclientcode"); }
+        }
+
+        private string m_tcEndclientname;
 
         [DataMember]
-        public string tcStartclientcode { get; set; }
+        public string tcEndclientname
+        {
+            get { return m_tcEndclientname; }
+            set { SetValue(ref m_tcEndclientname, value, "tcEndclientname"); }
+        }
+
+        private string m_tcStartclientcode;
 
         [DataMember]
-        public string tcStartclientname { get; set; }
+        public string tcStartclientcode
+        {
+            get { return m_tcStartclientcode; }
+            set { SetValue(ref m_tcStartclientcode, value, "tcStartclientcode"); }
+        }
+
+        private string m_tcStartclientname;
+
+        [DataMember]
+        public string tcStartclientname
+        {
+            get { return m_tcStartclientname; }
+            set { SetValue(ref m_tcStartclientname, value, "tcStartclientname"); }
+        }
     }
 }

@@ -18,5 +18,8 @@ namespace Model
 
         [DataMember]
         public string FatcaClientCategory { get; set; }
+
+        [DataMember]
+        public string Uccclientcategory { get; set; }
     }
 }

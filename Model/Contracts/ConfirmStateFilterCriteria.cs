@@ -5,7 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class ConfirmStateFilterCriteria
+    public class ConfirmStateFilterCriteria : ModelBase<ConfirmStateFilterCriteria>
     {
     }
 }

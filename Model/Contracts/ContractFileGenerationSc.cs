@@ -18,5 +18,23 @@ namespace Model
 
         [DataMember]
         public string lcClientName { get; set; }
+
+        [DataMember]
+        public string lcBranchCode { get; set; }
+
+        [DataMember]
+        public string lcDealerCode { get; set; }
+
+        [DataMember]
+        public string lcFamilyCode { get; set; }
+
+        [DataMember]
+        public string lcIntroducerCode { get; set; }
+
+        [DataMember]
+        public string lcRelationshipCode { get; set; }
+
+        [DataMember]
+        public string lcTeamLeader { get; set; }
     }
 }

@@ -24,5 +24,8 @@ namespace Model
 
         [DataMember]
         public string TransactionType { get; set; }
+
+        [DataMember]
+        public string BankName { get; set; }
     }
 }

@@ -12,5 +12,20 @@ namespace Model
 
         [DataMember]
         public int Depositheadindex { get; set; }
+
+        [DataMember]
+        public string nDeliverydephead { get; set; }
+
+        [DataMember]
+        public string nMTFdeposithead { get; set; }
+
+        [DataMember]
+        public string nMargindephead { get; set; }
+
+        [DataMember]
+        public string nMarginplusdephead { get; set; }
+
+        [DataMember]
+        public string nPTSTdeposithead { get; set; }
     }
 }

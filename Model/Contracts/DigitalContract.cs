@@ -5,9 +5,15 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class DigitalContract
+    public class DigitalContract : ModelBase<DigitalContract>
     {
+        private bool m_NSelect;
+
         [DataMember]
-        public bool NSelect { get; set; }
+        public bool NSelect
+        {
+            get { return m_NSelect; }
+            set { SetValue(ref m_NSelect, value, "NSelect"); }
+        }
     }
 }

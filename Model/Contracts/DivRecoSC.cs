@@ -7,5 +7,19 @@ namespace Model
     [DataContract]
     public class DivRecoSC
     {
+        [DataMember]
+        public string CSCRIPCODE { get; set; }
+
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
+
+        [DataMember]
+        public string DOPDATE { get; set; }
+
+        [DataMember]
+        public string NQUANTITY { get; set; }
+
+        [DataMember]
+        public string NVALUATION { get; set; }
     }
 }

@@ -27,5 +27,8 @@ namespace Model
 
         [DataMember]
         public bool NSelect { get; set; }
+
+        [DataMember]
+        public string CREPORTNAME { get; set; }
     }
 }

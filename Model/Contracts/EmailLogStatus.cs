@@ -24,5 +24,20 @@ namespace Model
 
         [DataMember]
         public string Status { get; set; }
+
+        [DataMember]
+        public string CBRANCHCODE { get; set; }
+
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
+
+        [DataMember]
+        public string NACTUALCNT { get; set; }
+
+        [DataMember]
+        public string NDIFF { get; set; }
+
+        [DataMember]
+        public string NZIPFILECNT { get; set; }
     }
 }

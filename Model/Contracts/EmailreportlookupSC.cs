@@ -15,5 +15,11 @@ namespace Model
 
         [DataMember]
         public int NINTERVALDAYS { get; set; }
+
+        [DataMember]
+        public string CREPORTCODE { get; set; }
+
+        [DataMember]
+        public string CREPORTNAME { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class EquateInstrumentSave
     {
         [DataMember]
-        public string ADDMARGINPERCENT { get; set; }
+        public int ADDMARGINPERCENT { get; set; }
 
         [DataMember]
         public string COMMONINSTRUMENTID { get; set; }

@@ -18,5 +18,8 @@ namespace Model
 
         [DataMember]
         public string OPERATION { get; set; }
+
+        [DataMember]
+        public string Exchange { get; set; }
     }
 }

@@ -7,5 +7,7 @@ namespace Model
     [DataContract]
     public class FirmDetails
     {
+        [DataMember]
+        public string FirmName { get; set; }
     }
 }

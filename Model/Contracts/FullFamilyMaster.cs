@@ -138,5 +138,8 @@ namespace Model
 
         [DataMember]
         public string crealfamilyname { get; set; }
+
+        [DataMember]
+        public string CENDFAMILYCODE { get; set; }
     }
 }

@@ -93,5 +93,38 @@ namespace Model
 
         [DataMember]
         public string TEL3 { get; set; }
+
+        [DataMember]
+        public string CJVNUMBER { get; set; }
+
+        [DataMember]
+        public string DPRINTDATE { get; set; }
+
+        [DataMember]
+        public string NCGSTAMOUNT { get; set; }
+
+        [DataMember]
+        public string NIGSTAMOUNT { get; set; }
+
+        [DataMember]
+        public string NJVAMOUNT { get; set; }
+
+        [DataMember]
+        public string NNOOFCOPIES { get; set; }
+
+        [DataMember]
+        public string NSGSTAMOUNT { get; set; }
+
+        [DataMember]
+        public string NUGSTAMOUNT { get; set; }
+
+        [DataMember]
+        public string OOWNCODE { get; set; }
+
+        [DataMember]
+        public string REPORTNAME { get; set; }
+
+        [DataMember]
+        public string _NSEL { get; set; }
     }
 }

@@ -18,5 +18,8 @@ namespace Model
 
         [DataMember]
         public double NVALFACTOR { get; set; }
+
+        [DataMember]
+        public string CSCRIPNAME { get; set; }
     }
 }

@@ -57,5 +57,26 @@ namespace Model
 
         [DataMember]
         public int NSTARTNO { get; set; }
+
+        [DataMember]
+        public string BenIDCode { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
+
+        [DataMember]
+        public string CDPCODE { get; set; }
+
+        [DataMember]
+        public string CERRORDESC { get; set; }
+
+        [DataMember]
+        public string CPREFIX { get; set; }
+
+        [DataMember]
+        public string NORGSTARTNO { get; set; }
     }
 }

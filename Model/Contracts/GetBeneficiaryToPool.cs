@@ -111,5 +111,14 @@ namespace Model
 
         [DataMember]
         public int StartSerial { get; set; }
+
+        [DataMember]
+        public string CDPCODE { get; set; }
+
+        [DataMember]
+        public string CDPID { get; set; }
+
+        [DataMember]
+        public string CPREFIX { get; set; }
     }
 }

@@ -18,5 +18,8 @@ namespace Model
 
         [DataMember]
         public double STARTS { get; set; }
+
+        [DataMember]
+        public string AUTOSRNO { get; set; }
     }
 }

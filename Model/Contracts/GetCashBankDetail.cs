@@ -66,5 +66,56 @@ namespace Model
 
         [DataMember]
         public string NPRODUCTCODE { get; set; }
+
+        [DataMember]
+        public string CREATEDBY { get; set; }
+
+        [DataMember]
+        public string CREDIT { get; set; }
+
+        [DataMember]
+        public string DEALER { get; set; }
+
+        [DataMember]
+        public string ENTRYDATETIME { get; set; }
+
+        [DataMember]
+        public string FAMILY { get; set; }
+
+        [DataMember]
+        public string INTRODUCER { get; set; }
+
+        [DataMember]
+        public string MODIFYBY { get; set; }
+
+        [DataMember]
+        public string NARRATION { get; set; }
+
+        [DataMember]
+        public string PRODUCT { get; set; }
+
+        [DataMember]
+        public string RELATIONSHIP { get; set; }
+
+        [DataMember]
+        public string SERIESCODE { get; set; }
+
+        [DataMember]
+        public string SUBCODE { get; set; }
+
+        [DataMember]
+        public string SUBFAMILY { get; set; }
+
+        [DataMember]
+        public string TEAMLEADER { get; set; }
+
+        [DataMember]
+        public string TERMINAL { get; set; }
+
+        [DataMember]
+        public string UTRNUMBER { get; set; }
+
+        [DataMember]
+        public string VDEBIT { get; set; }
     }
 }

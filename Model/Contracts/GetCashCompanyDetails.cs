@@ -18,5 +18,14 @@ namespace Model
 
         [DataMember]
         public string SYMBOL { get; set; }
+
+        [DataMember]
+        public string OLDSERIES { get; set; }
+
+        [DataMember]
+        public string OLDSTKCODE { get; set; }
+
+        [DataMember]
+        public string OLDSYMBOL { get; set; }
     }
 }

@@ -81,5 +81,8 @@ namespace Model
 
         [DataMember]
         public DateTime SquareOffTime { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
     }
 }

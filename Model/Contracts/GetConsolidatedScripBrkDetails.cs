@@ -42,5 +42,8 @@ namespace Model
 
         [DataMember]
         public string SCRIPNAME { get; set; }
+
+        [DataMember]
+        public string ROWID { get; set; }
     }
 }

@@ -18,5 +18,8 @@ namespace Model
 
         [DataMember]
         public string CDEVICE { get; set; }
+
+        [DataMember]
+        public string BROKNAME { get; set; }
     }
 }

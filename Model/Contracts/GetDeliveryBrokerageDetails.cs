@@ -24,5 +24,17 @@ namespace Model
 
         [DataMember]
         public double STARTS { get; set; }
+
+        [DataMember]
+        public string Naccountopen { get; set; }
+
+        [DataMember]
+        public string Naccountopencross { get; set; }
+
+        [DataMember]
+        public string Nincentiverate { get; set; }
+
+        [DataMember]
+        public string ROWID { get; set; }
     }
 }

@@ -21,5 +21,14 @@ namespace Model
 
         [DataMember]
         public string SYMBOL { get; set; }
+
+        [DataMember]
+        public string CODETYPE { get; set; }
+
+        [DataMember]
+        public string CSEGMENTPERMITTED { get; set; }
+
+        [DataMember]
+        public string OPERATION { get; set; }
     }
 }

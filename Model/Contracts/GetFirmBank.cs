@@ -9,5 +9,11 @@ namespace Model
     {
         [DataMember]
         public string BankCode { get; set; }
+
+        [DataMember]
+        public string BankName { get; set; }
+
+        [DataMember]
+        public string FirmBank { get; set; }
     }
 }

@@ -36,5 +36,8 @@ namespace Model
 
         [DataMember]
         public int VSQUARE { get; set; }
+
+        [DataMember]
+        public string ROWID { get; set; }
     }
 }

@@ -9,5 +9,8 @@ namespace Model
     {
         [DataMember]
         public string STR1 { get; set; }
+
+        [DataMember]
+        public string PaymentMode { get; set; }
     }
 }

@@ -32,7 +32,7 @@ namespace Model
         public string NINTERNETSOFTWARE { get; set; }
 
         [DataMember]
-        public string SOLDAMT { get; set; }
+        public int SOLDAMT { get; set; }
 
         [DataMember]
         public string SYMBOL { get; set; }

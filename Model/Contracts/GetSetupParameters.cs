@@ -360,5 +360,11 @@ namespace Model
 
         [DataMember]
         public string cRegioncode { get; set; }
+
+        [DataMember]
+        public string CChargeCode { get; set; }
+
+        [DataMember]
+        public string CExtracChgDescription { get; set; }
     }
 }

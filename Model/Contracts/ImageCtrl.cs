@@ -8,6 +8,6 @@ namespace Model
     public class ImageCtrl
     {
         [DataMember]
-        public byte[] bImage { get; set; }
+        public string bImage { get; set; }
     }
 }

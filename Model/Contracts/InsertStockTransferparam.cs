@@ -5,21 +5,51 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class InsertStockTransferparam
+    public class InsertStockTransferparam : ModelBase<InsertStockTransferparam>
     {
-        [DataMember]
-        public double? Qty { get; set; }
+        private double? m_Qty;
 
         [DataMember]
-        public DateTime? TransDate { get; set; }
+        public double? Qty
+        {
+            get { return m_Qty; }
+            set { SetValue(ref m_Qty, value, "Qty"); }
+        }
+
+        private DateTime? m_TransDate;
 
         [DataMember]
-        public getSettlementMaster SelectedBseEXchItem { get; set; }
+        public DateTime? TransDate
+        {
+            get { return m_TransDate; }
+            set { SetValue(ref m_TransDate, value, "TransDate"); }
+        }
+
+        private getSettlementMaster m_SelectedBseEXchItem;
 
         [DataMember]
-        public DateTime? Trasdt { get; set; }
+        public getSettlementMaster SelectedBseEXchItem
+        {
+            get { return m_SelectedBseEXchItem; }
+            set { SetValue(ref m_SelectedBseEXchItem, value, "SelectedBseEXchItem"); }
+        }
+
+        private DateTime? m_Trasdt;
 
         [DataMember]
-        public string ExchCode { get; set; }
+        public DateTime? Trasdt
+        {
+            get { return m_Trasdt; }
+            set { SetValue(ref m_Trasdt, value, "Trasdt"); }
+        }
+
+        private string m_ExchCode;
+
+        [DataMember]
+        public string ExchCode
+        {
+            get { return m_ExchCode; }
+            set { SetValue(ref m_ExchCode, value, "ExchCode"); }
+        }
     }
 }

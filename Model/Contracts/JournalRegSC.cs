@@ -15,5 +15,14 @@ namespace Model
 
         [DataMember]
         public string VALLAN { get; set; }
+
+        [DataMember]
+        public string DESCRIPT { get; set; }
+
+        [DataMember]
+        public string EXCHANGE { get; set; }
+
+        [DataMember]
+        public string JVNAME { get; set; }
     }
 }

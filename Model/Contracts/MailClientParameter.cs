@@ -5,33 +5,87 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class MailClientParameter
+    public class MailClientParameter : ModelBase<MailClientParameter>
     {
-        [DataMember]
-        public int FinancialYear { get; set; }
+        private int m_FinancialYear;
 
         [DataMember]
-        public string FirmName { get; set; }
+        public int FinancialYear
+        {
+            get { return m_FinancialYear; }
+            set { SetValue(ref m_FinancialYear, value, "FinancialYear"); }
+        }
+
+        private string m_FirmName;
 
         [DataMember]
-        public string UserAction { get; set; }
+        public string FirmName
+        {
+            get { return m_FirmName; }
+            set { SetValue(ref m_FirmName, value, "FirmName"); }
+        }
+
+        private string m_UserAction;
 
         [DataMember]
-        public JobType jobType { get; set; }
+        public string UserAction
+        {
+            get { return m_UserAction; }
+            set { SetValue(ref m_UserAction, value, "UserAction"); }
+        }
+
+        private JobType m_jobType;
 
         [DataMember]
-        public object[] JobName { get; set; }
+        public JobType jobType
+        {
+            get { return m_jobType; }
+            set { SetValue(ref m_jobType, value, "jobType"); }
+        }
+
+        private object[] m_JobName;
 
         [DataMember]
-        public string JobStartTime { get; set; }
+        public object[] JobName
+        {
+            get { return m_JobName; }
+            set { SetValue(ref m_JobName, value, "JobName"); }
+        }
+
+        private string m_JobStartTime;
 
         [DataMember]
-        public string MailURL { get; set; }
+        public string JobStartTime
+        {
+            get { return m_JobStartTime; }
+            set { SetValue(ref m_JobStartTime, value, "JobStartTime"); }
+        }
+
+        private string m_MailURL;
 
         [DataMember]
-        public string TempUrl { get; set; }
+        public string MailURL
+        {
+            get { return m_MailURL; }
+            set { SetValue(ref m_MailURL, value, "MailURL"); }
+        }
+
+        private string m_TempUrl;
 
         [DataMember]
-        public DateTime TransReportDate { get; set; }
+        public string TempUrl
+        {
+            get { return m_TempUrl; }
+            set { SetValue(ref m_TempUrl, value, "TempUrl"); }
+        }
+
+        private DateTime m_TransReportDate;
+
+        [DataMember]
+        public DateTime TransReportDate
+        {
+            get { return m_TransReportDate; }
+            set { SetValue(ref m_TransReportDate, value, "TransReportDate"); }
+        }
     }
 }

@@ -5,7 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class MailContent
+    public class MailContent : ModelBase<MailContent>
     {
     }
 }

@@ -5,9 +5,15 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class MannualBankRecoParam
+    public class MannualBankRecoParam : ModelBase<MannualBankRecoParam>
     {
+        private bool m_IsCheckAll;
+
         [DataMember]
-        public bool IsCheckAll { get; set; }
+        public bool IsCheckAll
+        {
+            get { return m_IsCheckAll; }
+            set { SetValue(ref m_IsCheckAll, value, "IsCheckAll"); }
+        }
     }
 }

@@ -90,5 +90,14 @@ namespace Model
 
         [DataMember]
         public int NBROKPERCONTRACT { get; set; }
+
+        [DataMember]
+        public string CACTIVE { get; set; }
+
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
+
+        [DataMember]
+        public string CSOLDBRCODE { get; set; }
     }
 }

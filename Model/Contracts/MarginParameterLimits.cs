@@ -183,5 +183,8 @@ namespace Model
 
         [DataMember]
         public int Count { get; set; }
+
+        [DataMember]
+        public string productName { get; set; }
     }
 }

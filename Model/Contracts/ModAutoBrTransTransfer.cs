@@ -56,7 +56,7 @@ namespace Model
         public double NGENERALDENOMINATOR { get; set; }
 
         [DataMember]
-        public string NGENERALNUMERATOR { get; set; }
+        public int NGENERALNUMERATOR { get; set; }
 
         [DataMember]
         public string NSETTLEMENT { get; set; }

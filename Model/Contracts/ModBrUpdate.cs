@@ -29,10 +29,10 @@ namespace Model
         public double nFinalrate { get; set; }
 
         [DataMember]
-        public string nReplaceprodcode { get; set; }
+        public int nReplaceprodcode { get; set; }
 
         [DataMember]
-        public string nSubtransaction { get; set; }
+        public long nSubtransaction { get; set; }
 
         [DataMember]
         public string nTransaction { get; set; }

@@ -48,5 +48,17 @@ namespace Model
 
         [DataMember]
         public string tcMainFilename { get; set; }
+
+        [DataMember]
+        public string CORIGINALFileName { get; set; }
+
+        [DataMember]
+        public string DENDDATE { get; set; }
+
+        [DataMember]
+        public string NADDHAVALA { get; set; }
+
+        [DataMember]
+        public string NADDOBLIG { get; set; }
     }
 }

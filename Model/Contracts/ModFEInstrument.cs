@@ -7,5 +7,7 @@ namespace Model
     [DataContract]
     public class ModFEInstrument
     {
+        [DataMember]
+        public string instrTemplateCode { get; set; }
     }
 }

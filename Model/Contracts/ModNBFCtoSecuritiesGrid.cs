@@ -20,6 +20,9 @@ namespace Model
         public int limitAllowed { get; set; }
 
         [DataMember]
-        public string limitSanctioned { get; set; }
+        public int limitSanctioned { get; set; }
+
+        [DataMember]
+        public string SaveFlag { get; set; }
     }
 }

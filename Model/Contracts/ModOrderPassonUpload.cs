@@ -11,7 +11,7 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NORDERPASSON1 { get; set; }
+        public int NORDERPASSON1 { get; set; }
 
         [DataMember]
         public string NORDERPASSON2 { get; set; }

@@ -9,5 +9,17 @@ namespace Model
     {
         [DataMember]
         public string cExchange { get; set; }
+
+        [DataMember]
+        public string cSymbol { get; set; }
+
+        [DataMember]
+        public string nClientLimit { get; set; }
+
+        [DataMember]
+        public string nScripLimit { get; set; }
+
+        [DataMember]
+        public string nTMMemberLimit { get; set; }
     }
 }

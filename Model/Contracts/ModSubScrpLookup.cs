@@ -12,5 +12,8 @@ namespace Model
 
         [DataMember]
         public string cchargecode { get; set; }
+
+        [DataMember]
+        public string cchargedesc { get; set; }
     }
 }

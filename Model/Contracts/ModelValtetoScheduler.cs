@@ -69,5 +69,23 @@ namespace Model
 
         [DataMember]
         public string JobEndTime { get; set; }
+
+        [DataMember]
+        public string EmailFrom { get; set; }
+
+        [DataMember]
+        public string EmailSMSSendOn { get; set; }
+
+        [DataMember]
+        public string EmailTo { get; set; }
+
+        [DataMember]
+        public string FileName { get; set; }
+
+        [DataMember]
+        public string JobType { get; set; }
+
+        [DataMember]
+        public string Mobile { get; set; }
     }
 }

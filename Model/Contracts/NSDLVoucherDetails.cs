@@ -57,5 +57,29 @@ namespace Model
 
         [DataMember]
         public decimal NVALUE { get; set; }
+
+        [DataMember]
+        public string CACCOUNTCODE { get; set; }
+
+        [DataMember]
+        public string CACCOUNTNAME { get; set; }
+
+        [DataMember]
+        public string CBANKACCOUNTNUMBER { get; set; }
+
+        [DataMember]
+        public string CBANKCODE { get; set; }
+
+        [DataMember]
+        public string CDEBITCREDIT { get; set; }
+
+        [DataMember]
+        public string CISIN { get; set; }
+
+        [DataMember]
+        public string CISINNAME { get; set; }
+
+        [DataMember]
+        public string CRECEIPTCHEQUENO { get; set; }
     }
 }

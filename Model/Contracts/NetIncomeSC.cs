@@ -24,5 +24,38 @@ namespace Model
 
         [DataMember]
         public double NTOTINCOME { get; set; }
+
+        [DataMember]
+        public string BRANCHCODE { get; set; }
+
+        [DataMember]
+        public string BRANCHNAME { get; set; }
+
+        [DataMember]
+        public string BRANCHTYPE { get; set; }
+
+        [DataMember]
+        public string CROCODE { get; set; }
+
+        [DataMember]
+        public string CRONAME { get; set; }
+
+        [DataMember]
+        public string CZOCODE { get; set; }
+
+        [DataMember]
+        public string CZONAME { get; set; }
+
+        [DataMember]
+        public string NHOSHARE { get; set; }
+
+        [DataMember]
+        public string NHOSHAREPERC { get; set; }
+
+        [DataMember]
+        public string NNETPROFITLOSS { get; set; }
+
+        [DataMember]
+        public string NPARTSHARE { get; set; }
     }
 }

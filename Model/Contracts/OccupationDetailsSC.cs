@@ -12,5 +12,8 @@ namespace Model
 
         [DataMember]
         public string COCCUPATIONDESC { get; set; }
+
+        [DataMember]
+        public string ReadOnly { get; set; }
     }
 }

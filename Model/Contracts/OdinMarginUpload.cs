@@ -248,7 +248,7 @@ namespace Model
         public DateTime cashPayinDate { get; set; }
 
         [DataMember]
-        public string financialDate { get; set; }
+        public DateTime financialDate { get; set; }
 
         [DataMember]
         public int grossCheck { get; set; }

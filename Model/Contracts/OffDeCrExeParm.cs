@@ -68,7 +68,7 @@ namespace Model
         public string OPTIONTYP { get; set; }
 
         [DataMember]
-        public string RowId { get; set; }
+        public int? RowId { get; set; }
 
         [DataMember]
         public string TCPRODUCTTYPE { get; set; }

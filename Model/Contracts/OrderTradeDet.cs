@@ -35,7 +35,7 @@ namespace Model
         public double BrokCont { get; set; }
 
         [DataMember]
-        public string nTurnMarketvalue { get; set; }
+        public double nTurnMarketvalue { get; set; }
 
         [DataMember]
         public double nExLotQuantity { get; set; }

@@ -5,15 +5,33 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class PDFStatus
+    public class PDFStatus : ModelBase<PDFStatus>
     {
-        [DataMember]
-        public string FileStatus { get; set; }
+        private string m_FileStatus;
 
         [DataMember]
-        public string FileName { get; set; }
+        public string FileStatus
+        {
+            get { return m_FileStatus; }
+            set { SetValue(ref m_FileStatus, value, "FileStatus"); }
+        }
+
+        private string m_FileName;
 
         [DataMember]
-        public DateTime EndDateTime { get; set; }
+        public string FileName
+        {
+            get { return m_FileName; }
+            set { SetValue(ref m_FileName, value, "FileName"); }
+        }
+
+        private DateTime m_EndDateTime;
+
+        [DataMember]
+        public DateTime EndDateTime
+        {
+            get { return m_EndDateTime; }
+            set { SetValue(ref m_EndDateTime, value, "EndDateTime"); }
+        }
     }
 }

@@ -5,18 +5,42 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class POAStockinTransit
+    public class POAStockinTransit : ModelBase<POAStockinTransit>
     {
-        [DataMember]
-        public DateTime HoldDate { get; set; }
+        private DateTime m_HoldDate;
 
         [DataMember]
-        public DateTime InTransitDate { get; set; }
+        public DateTime HoldDate
+        {
+            get { return m_HoldDate; }
+            set { SetValue(ref m_HoldDate, value, "HoldDate"); }
+        }
+
+        private DateTime m_InTransitDate;
 
         [DataMember]
-        public getSettlementMaster SelectedBseEXchItem { get; set; }
+        public DateTime InTransitDate
+        {
+            get { return m_InTransitDate; }
+            set { SetValue(ref m_InTransitDate, value, "InTransitDate"); }
+        }
+
+        private getSettlementMaster m_SelectedBseEXchItem;
 
         [DataMember]
-        public DateTime TrnDate { get; set; }
+        public getSettlementMaster SelectedBseEXchItem
+        {
+            get { return m_SelectedBseEXchItem; }
+            set { SetValue(ref m_SelectedBseEXchItem, value, "SelectedBseEXchItem"); }
+        }
+
+        private DateTime m_TrnDate;
+
+        [DataMember]
+        public DateTime TrnDate
+        {
+            get { return m_TrnDate; }
+            set { SetValue(ref m_TrnDate, value, "TrnDate"); }
+        }
     }
 }

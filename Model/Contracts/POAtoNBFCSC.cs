@@ -38,10 +38,10 @@ namespace Model
         public string CVALLAN { get; set; }
 
         [DataMember]
-        public string NCURRENTSTOCK { get; set; }
+        public int NCURRENTSTOCK { get; set; }
 
         [DataMember]
-        public string NPOAQTY { get; set; }
+        public int NPOAQTY { get; set; }
 
         [DataMember]
         public DateTime OP_DATE { get; set; }

@@ -57,5 +57,26 @@ namespace Model
 
         [DataMember]
         public int NPHYCHEQUENO { get; set; }
+
+        [DataMember]
+        public string CPRINTOUTLAYOUT { get; set; }
+
+        [DataMember]
+        public string CTERMINAL { get; set; }
+
+        [DataMember]
+        public string LDOMAINEXP { get; set; }
+
+        [DataMember]
+        public string LENCRYPTION { get; set; }
+
+        [DataMember]
+        public string LPAUSE { get; set; }
+
+        [DataMember]
+        public string LPLAINCHEQUE { get; set; }
+
+        [DataMember]
+        public string LPRINTCLINAMENO { get; set; }
     }
 }

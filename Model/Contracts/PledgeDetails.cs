@@ -18,5 +18,8 @@ namespace Model
 
         [DataMember]
         public int NEXCHANGEMARGIN { get; set; }
+
+        [DataMember]
+        public string PledgeeIDCode { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class PledgeReqDetails
     {
         [DataMember]
-        public string NQUANTITYPASSED { get; set; }
+        public double NQUANTITYPASSED { get; set; }
 
         [DataMember]
         public double NBALANCEQTY { get; set; }
@@ -32,9 +32,9 @@ namespace Model
         public double NCARRYFRWDQTY { get; set; }
 
         [DataMember]
-        public string NPERMISSIBLEQTY { get; set; }
+        public double NPERMISSIBLEQTY { get; set; }
 
         [DataMember]
-        public double NTOTALQUANTITY { get; set; }
+        public string NTOTALQUANTITY { get; set; }
     }
 }

@@ -15,5 +15,8 @@ namespace Model
 
         [DataMember]
         public string cExchCode { get; set; }
+
+        [DataMember]
+        public string Branch_Name { get; set; }
     }
 }

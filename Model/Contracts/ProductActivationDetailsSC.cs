@@ -18,5 +18,17 @@ namespace Model
 
         [DataMember]
         public string Cpayoutstatusquo { get; set; }
+
+        [DataMember]
+        public string Cpayoutstatus { get; set; }
+
+        [DataMember]
+        public string Dtactivationdate { get; set; }
+
+        [DataMember]
+        public string cSegmentCode { get; set; }
+
+        [DataMember]
+        public string cproductCode { get; set; }
     }
 }

@@ -15,5 +15,11 @@ namespace Model
 
         [DataMember]
         public string CPRODUCTDESCRIPTION { get; set; }
+
+        [DataMember]
+        public string ProductCode { get; set; }
+
+        [DataMember]
+        public string ProductDescription { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string Productname { get; set; }
 
         [DataMember]
-        public string Productcode { get; set; }
+        public int Productcode { get; set; }
 
         [DataMember]
         public string Cprodflag { get; set; }

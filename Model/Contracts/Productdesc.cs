@@ -9,5 +9,11 @@ namespace Model
     {
         [DataMember]
         public int NPRODUCTCODE { get; set; }
+
+        [DataMember]
+        public string nproduct { get; set; }
+
+        [DataMember]
+        public string tcProductfilter { get; set; }
     }
 }

@@ -24,5 +24,44 @@ namespace Model
 
         [DataMember]
         public byte[] PSENDERIMAGE { get; set; }
+
+        [DataMember]
+        public string CBRANCHNAME { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
+
+        [DataMember]
+        public string CIMEINUMBER { get; set; }
+
+        [DataMember]
+        public string CMOBILE { get; set; }
+
+        [DataMember]
+        public string CRELATIONNAME { get; set; }
+
+        [DataMember]
+        public string CRETURNMESSAGE { get; set; }
+
+        [DataMember]
+        public string DDATEOFRECEIPT { get; set; }
+
+        [DataMember]
+        public string NBRANCHCODE { get; set; }
+
+        [DataMember]
+        public string NPARENTTOKENNUMBER { get; set; }
+
+        [DataMember]
+        public string NPENDINGDAYS { get; set; }
+
+        [DataMember]
+        public string NRELATIONCODE { get; set; }
+
+        [DataMember]
+        public string NTOKENNUMBER { get; set; }
     }
 }

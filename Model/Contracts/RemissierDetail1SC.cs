@@ -44,16 +44,16 @@ namespace Model
         public double Futuresrate14 { get; set; }
 
         [DataMember]
-        public string Jobbingrate11 { get; set; }
+        public double Jobbingrate11 { get; set; }
 
         [DataMember]
-        public string Jobbingrate12 { get; set; }
+        public double Jobbingrate12 { get; set; }
 
         [DataMember]
-        public string Jobbingrate13 { get; set; }
+        public double Jobbingrate13 { get; set; }
 
         [DataMember]
-        public string Jobbingrate14 { get; set; }
+        public double Jobbingrate14 { get; set; }
 
         [DataMember]
         public double Optionrate11 { get; set; }

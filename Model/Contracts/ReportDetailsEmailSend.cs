@@ -5,18 +5,42 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class ReportDetailsEmailSend
+    public class ReportDetailsEmailSend : ModelBase<ReportDetailsEmailSend>
     {
-        [DataMember]
-        public string cReportBody { get; set; }
+        private string m_cReportBody;
 
         [DataMember]
-        public string cReportCode { get; set; }
+        public string cReportBody
+        {
+            get { return m_cReportBody; }
+            set { SetValue(ref m_cReportBody, value, "cReportBody"); }
+        }
+
+        private string m_cReportCode;
 
         [DataMember]
-        public string RowState { get; set; }
+        public string cReportCode
+        {
+            get { return m_cReportCode; }
+            set { SetValue(ref m_cReportCode, value, "cReportCode"); }
+        }
+
+        private string m_RowState;
 
         [DataMember]
-        public string urowhandle { get; set; }
+        public string RowState
+        {
+            get { return m_RowState; }
+            set { SetValue(ref m_RowState, value, "RowState"); }
+        }
+
+        private string m_urowhandle;
+
+        [DataMember]
+        public string urowhandle
+        {
+            get { return m_urowhandle; }
+            set { SetValue(ref m_urowhandle, value, "urowhandle"); }
+        }
     }
 }

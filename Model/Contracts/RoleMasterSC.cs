@@ -14,6 +14,9 @@ namespace Model
         public long NMENUINDEX { get; set; }
 
         [DataMember]
-        public long NROLEINDEX { get; set; }
+        public string NROLEINDEX { get; set; }
+
+        [DataMember]
+        public string CROLENAME { get; set; }
     }
 }

@@ -24,5 +24,8 @@ namespace Model
 
         [DataMember]
         public string CLIENTNAME { get; set; }
+
+        [DataMember]
+        public string CClifomarac { get; set; }
     }
 }

@@ -7,5 +7,13 @@ namespace Model
     [DataContract]
     public class SMSChargesDtlsSC
     {
+        [DataMember]
+        public string DESCRIPTION { get; set; }
+
+        [DataMember]
+        public string INCORRECTVALUE { get; set; }
+
+        [DataMember]
+        public string VOUCHERNO { get; set; }
     }
 }

@@ -9,5 +9,11 @@ namespace Model
     {
         [DataMember]
         public string ExchangeOperation { get; set; }
+
+        [DataMember]
+        public string CTCLTerminalID { get; set; }
+
+        [DataMember]
+        public string NROWNUMBER { get; set; }
     }
 }

@@ -78,5 +78,14 @@ namespace Model
 
         [DataMember]
         public string insubproductcode { get; set; }
+
+        [DataMember]
+        public string CDESCRIPTION { get; set; }
+
+        [DataMember]
+        public string CVOUCHERNO { get; set; }
+
+        [DataMember]
+        public string NINCORRECTVAL { get; set; }
     }
 }

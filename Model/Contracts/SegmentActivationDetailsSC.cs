@@ -33,5 +33,23 @@ namespace Model
 
         [DataMember]
         public string dUCCRegddate { get; set; }
+
+        [DataMember]
+        public string Cremarks { get; set; }
+
+        [DataMember]
+        public string Dtactivationdate { get; set; }
+
+        [DataMember]
+        public string Dtagreementdate { get; set; }
+
+        [DataMember]
+        public string Dtperiodfrom { get; set; }
+
+        [DataMember]
+        public string Dtperiodto { get; set; }
+
+        [DataMember]
+        public string cSegmentCode { get; set; }
     }
 }

@@ -18,5 +18,11 @@ namespace Model
 
         [DataMember]
         public int NSelect { get; set; }
+
+        [DataMember]
+        public string Exchange { get; set; }
+
+        [DataMember]
+        public string Symbol { get; set; }
     }
 }

@@ -18,5 +18,8 @@ namespace Model
 
         [DataMember]
         public string Csendsms { get; set; }
+
+        [DataMember]
+        public string Nvalue { get; set; }
     }
 }

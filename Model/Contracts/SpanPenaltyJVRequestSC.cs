@@ -5,7 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class SpanPenaltyJVRequestSC
+    public class SpanPenaltyJVRequestSC : ModelBase<SpanPenaltyJVRequestSC>
     {
     }
 }

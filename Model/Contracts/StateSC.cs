@@ -9,5 +9,8 @@ namespace Model
     {
         [DataMember]
         public string cstate { get; set; }
+
+        [DataMember]
+        public string cState { get; set; }
     }
 }

@@ -63,5 +63,50 @@ namespace Model
 
         [DataMember]
         public int nRecordstatus { get; set; }
+
+        [DataMember]
+        public string Cstampstate { get; set; }
+
+        [DataMember]
+        public string FIBSACCT { get; set; }
+
+        [DataMember]
+        public string JVDATE { get; set; }
+
+        [DataMember]
+        public string JVNUMBER { get; set; }
+
+        [DataMember]
+        public string JVOOWNCODE { get; set; }
+
+        [DataMember]
+        public string NINCOMEFLAG { get; set; }
+
+        [DataMember]
+        public string NINVOICENO { get; set; }
+
+        [DataMember]
+        public string nDeliverymaximumamount { get; set; }
+
+        [DataMember]
+        public string nDeliveryminimumamount { get; set; }
+
+        [DataMember]
+        public string nExAssstampcharges { get; set; }
+
+        [DataMember]
+        public string nJobmaximumamount { get; set; }
+
+        [DataMember]
+        public string nJobminimumamount { get; set; }
+
+        [DataMember]
+        public string nOfferforsalecharges { get; set; }
+
+        [DataMember]
+        public string nOptionstampcharges { get; set; }
+
+        [DataMember]
+        public string nTakeovercharges { get; set; }
     }
 }

@@ -7,5 +7,7 @@ namespace Model
     [DataContract]
     public class States
     {
+        [DataMember]
+        public string cstate { get; set; }
     }
 }

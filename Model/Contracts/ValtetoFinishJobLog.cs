@@ -15,5 +15,26 @@ namespace Model
 
         [DataMember]
         public string Status { get; set; }
+
+        [DataMember]
+        public string EndDate { get; set; }
+
+        [DataMember]
+        public string EndTime { get; set; }
+
+        [DataMember]
+        public string ExchangeCode { get; set; }
+
+        [DataMember]
+        public string FileName { get; set; }
+
+        [DataMember]
+        public string JobName { get; set; }
+
+        [DataMember]
+        public string Remarks { get; set; }
+
+        [DataMember]
+        public string StartTime { get; set; }
     }
 }

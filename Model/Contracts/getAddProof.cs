@@ -12,5 +12,14 @@ namespace Model
 
         [DataMember]
         public string CMAINADDPROOFDESC { get; set; }
+
+        [DataMember]
+        public string ReadOnly { get; set; }
+
+        [DataMember]
+        public string cIDType { get; set; }
+
+        [DataMember]
+        public string cKycDocuments { get; set; }
     }
 }

@@ -7,5 +7,13 @@ namespace Model
     [DataContract]
     public class getBeneficaryCharges
     {
+        [DataMember]
+        public string CDESCRIPTION { get; set; }
+
+        [DataMember]
+        public string CVOUCHERNO { get; set; }
+
+        [DataMember]
+        public string NINCORRECTVAL { get; set; }
     }
 }

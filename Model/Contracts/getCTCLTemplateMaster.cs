@@ -78,5 +78,38 @@ namespace Model
 
         [DataMember]
         public bool isSelected { get; set; }
+
+        [DataMember]
+        public string Code { get; set; }
+
+        [DataMember]
+        public string Exchange { get; set; }
+
+        [DataMember]
+        public string ExchangeID { get; set; }
+
+        [DataMember]
+        public string ExpiryDate { get; set; }
+
+        [DataMember]
+        public string InstrumentType { get; set; }
+
+        [DataMember]
+        public string OptionType { get; set; }
+
+        [DataMember]
+        public string SegmentID { get; set; }
+
+        [DataMember]
+        public string SegmentName { get; set; }
+
+        [DataMember]
+        public string Series { get; set; }
+
+        [DataMember]
+        public string StrikePrice { get; set; }
+
+        [DataMember]
+        public string Symbol { get; set; }
     }
 }

@@ -53,7 +53,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public string NEXCHCD { get; set; }
+        public int NEXCHCD { get; set; }
 
         [DataMember]
         public string _nexchcode { get; set; }
@@ -84,5 +84,17 @@ namespace Model
 
         [DataMember]
         public int NREASONCODE { get; set; }
+
+        [DataMember]
+        public string EXCHBROK { get; set; }
+
+        [DataMember]
+        public string ExchCode { get; set; }
+
+        [DataMember]
+        public string Exchange { get; set; }
+
+        [DataMember]
+        public string tcExchangecode { get; set; }
     }
 }

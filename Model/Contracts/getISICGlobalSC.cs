@@ -7,5 +7,7 @@ namespace Model
     [DataContract]
     public class getISICGlobalSC
     {
+        [DataMember]
+        public string IsReadOnly { get; set; }
     }
 }

@@ -7,5 +7,7 @@ namespace Model
     [DataContract]
     public class getISICLocalSC
     {
+        [DataMember]
+        public string IsReadOnly { get; set; }
     }
 }

@@ -12,5 +12,14 @@ namespace Model
 
         [DataMember]
         public string Cdescription { get; set; }
+
+        [DataMember]
+        public string CSeHolNationality { get; set; }
+
+        [DataMember]
+        public string CThirdHolNationality { get; set; }
+
+        [DataMember]
+        public string IsReadOnly { get; set; }
     }
 }

@@ -25,6 +25,9 @@ namespace Model
         [DataMember]
         public string PURPOSE { get; set; }
 
+        [DataMember]
+        public string NARRATECODE { get; set; }
+
         /// <summary>Holds no resources; the callers dispose it when they are done with it.</summary>
         public void Dispose()
         {

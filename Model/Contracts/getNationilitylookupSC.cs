@@ -12,5 +12,8 @@ namespace Model
 
         [DataMember]
         public string Cnationalitydesc { get; set; }
+
+        [DataMember]
+        public string IsReadOnly { get; set; }
     }
 }

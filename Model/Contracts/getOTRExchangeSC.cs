@@ -29,7 +29,7 @@ namespace Model
         public double NMINUSVALUE { get; set; }
 
         [DataMember]
-        public string NCONTRACT { get; set; }
+        public int NCONTRACT { get; set; }
 
         [DataMember]
         public string CRECTYPE { get; set; }

@@ -15,5 +15,23 @@ namespace Model
 
         [DataMember]
         public string CERRORDESC { get; set; }
+
+        [DataMember]
+        public string CDEPOSITORY { get; set; }
+
+        [DataMember]
+        public string CDPCODE { get; set; }
+
+        [DataMember]
+        public string CPREFIX { get; set; }
+
+        [DataMember]
+        public string NMAXLINE { get; set; }
+
+        [DataMember]
+        public string NORGSTARTNO { get; set; }
+
+        [DataMember]
+        public string NSTARTNO { get; set; }
     }
 }

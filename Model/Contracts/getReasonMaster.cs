@@ -12,5 +12,23 @@ namespace Model
 
         [DataMember]
         public string cReasonName { get; set; }
+
+        [DataMember]
+        public string ReadOnly { get; set; }
+
+        [DataMember]
+        public string cTaxPayReason1 { get; set; }
+
+        [DataMember]
+        public string cTaxPayReason2 { get; set; }
+
+        [DataMember]
+        public string cTaxPayReason3 { get; set; }
+
+        [DataMember]
+        public string cTaxPayReason4 { get; set; }
+
+        [DataMember]
+        public string cTaxPayReason5 { get; set; }
     }
 }

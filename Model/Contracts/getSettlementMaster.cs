@@ -17,7 +17,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public decimal VALLAN { get; set; }
+        public double VALLAN { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string GROUPNAME { get; set; }
 
         [DataMember]
-        public DateTime? OP_DATE { get; set; }
+        public DateTime OP_DATE { get; set; }
 
         [DataMember]
         public string SEGMENTPERMITTED { get; set; }
@@ -114,5 +114,47 @@ namespace Model
 
         [DataMember]
         public string tcsegcode { get; set; }
+
+        [DataMember]
+        public string BBILLFILE { get; set; }
+
+        [DataMember]
+        public string BDAILYMARGINFILE { get; set; }
+
+        [DataMember]
+        public string BDEMATIOFILE { get; set; }
+
+        [DataMember]
+        public string BFINANCIALPOSTING { get; set; }
+
+        [DataMember]
+        public string BHAVALAFILE { get; set; }
+
+        [DataMember]
+        public string BNODELIVERYFILE { get; set; }
+
+        [DataMember]
+        public string BOOKTYPE { get; set; }
+
+        [DataMember]
+        public string BSAUDAFILE { get; set; }
+
+        [DataMember]
+        public string BSHAREIOFILE { get; set; }
+
+        [DataMember]
+        public string BVOLATILITYFILE { get; set; }
+
+        [DataMember]
+        public string EXCHANGE { get; set; }
+
+        [DataMember]
+        public string SEGMENT { get; set; }
+
+        [DataMember]
+        public string SETTLEMENT_NO { get; set; }
+
+        [DataMember]
+        public string SETTLEMENT_NO_NEXT { get; set; }
     }
 }

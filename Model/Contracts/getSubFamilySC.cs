@@ -15,5 +15,17 @@ namespace Model
 
         [DataMember]
         public string cBranchcode { get; set; }
+
+        [DataMember]
+        public string Citycor { get; set; }
+
+        [DataMember]
+        public string Cityper { get; set; }
+
+        [DataMember]
+        public string Statecor { get; set; }
+
+        [DataMember]
+        public string Stateper { get; set; }
     }
 }

@@ -21,5 +21,41 @@ namespace Model
 
         [DataMember]
         public int NDAMOUNT { get; set; }
+
+        [DataMember]
+        public string CBOOKTYPE { get; set; }
+
+        [DataMember]
+        public string CCHEQUE { get; set; }
+
+        [DataMember]
+        public string CDESCRIPTION { get; set; }
+
+        [DataMember]
+        public string CEXCHCODE { get; set; }
+
+        [DataMember]
+        public string CFINALDRCR { get; set; }
+
+        [DataMember]
+        public string CPANNO { get; set; }
+
+        [DataMember]
+        public string CSELECTTYPE { get; set; }
+
+        [DataMember]
+        public string CTERMCODE { get; set; }
+
+        [DataMember]
+        public string CTRANSACTIONTYPE { get; set; }
+
+        [DataMember]
+        public string DENTRYDATE { get; set; }
+
+        [DataMember]
+        public string DTRANSACTIONDATE { get; set; }
+
+        [DataMember]
+        public string NSETTLEMENT { get; set; }
     }
 }

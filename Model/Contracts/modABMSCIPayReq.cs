@@ -63,5 +63,14 @@ namespace Model
 
         [DataMember]
         public string IntraDay { get; set; }
+
+        [DataMember]
+        public string CIFNumber { get; set; }
+
+        [DataMember]
+        public string CPanNum { get; set; }
+
+        [DataMember]
+        public string Cmobileno { get; set; }
     }
 }

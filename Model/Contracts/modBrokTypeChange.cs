@@ -51,5 +51,8 @@ namespace Model
 
         [DataMember]
         public string dDate { get; set; }
+
+        [DataMember]
+        public string cDataSelect { get; set; }
     }
 }

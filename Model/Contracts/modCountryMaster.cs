@@ -9,5 +9,8 @@ namespace Model
     {
         [DataMember]
         public string cCountryName { get; set; }
+
+        [DataMember]
+        public string ReadOnly { get; set; }
     }
 }

@@ -5,27 +5,69 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class modCustodialMarkUnmarkparam
+    public class modCustodialMarkUnmarkparam : ModelBase<modCustodialMarkUnmarkparam>
     {
-        [DataMember]
-        public DateTime? Trasdt { get; set; }
+        private DateTime? m_Trasdt;
 
         [DataMember]
-        public int tnAngleselection { get; set; }
+        public DateTime? Trasdt
+        {
+            get { return m_Trasdt; }
+            set { SetValue(ref m_Trasdt, value, "Trasdt"); }
+        }
+
+        private int m_tnAngleselection;
 
         [DataMember]
-        public string ClientCode { get; set; }
+        public int tnAngleselection
+        {
+            get { return m_tnAngleselection; }
+            set { SetValue(ref m_tnAngleselection, value, "tnAngleselection"); }
+        }
+
+        private string m_ClientCode;
 
         [DataMember]
-        public string ScripCode { get; set; }
+        public string ClientCode
+        {
+            get { return m_ClientCode; }
+            set { SetValue(ref m_ClientCode, value, "ClientCode"); }
+        }
+
+        private string m_ScripCode;
 
         [DataMember]
-        public string tcTrantype { get; set; }
+        public string ScripCode
+        {
+            get { return m_ScripCode; }
+            set { SetValue(ref m_ScripCode, value, "ScripCode"); }
+        }
+
+        private string m_tcTrantype;
 
         [DataMember]
-        public string tcCashsettlementfilter { get; set; }
+        public string tcTrantype
+        {
+            get { return m_tcTrantype; }
+            set { SetValue(ref m_tcTrantype, value, "tcTrantype"); }
+        }
+
+        private string m_tcCashsettlementfilter;
 
         [DataMember]
-        public string tcFosettlementfilter { get; set; }
+        public string tcCashsettlementfilter
+        {
+            get { return m_tcCashsettlementfilter; }
+            set { SetValue(ref m_tcCashsettlementfilter, value, "tcCashsettlementfilter"); }
+        }
+
+        private string m_tcFosettlementfilter;
+
+        [DataMember]
+        public string tcFosettlementfilter
+        {
+            get { return m_tcFosettlementfilter; }
+            set { SetValue(ref m_tcFosettlementfilter, value, "tcFosettlementfilter"); }
+        }
     }
 }

@@ -7,5 +7,7 @@ namespace Model
     [DataContract]
     public class modGender
     {
+        [DataMember]
+        public string ReadOnly { get; set; }
     }
 }

@@ -17,10 +17,10 @@ namespace Model
         public string cIntstrumentType { get; set; }
 
         [DataMember]
-        public string dEndDate { get; set; }
+        public DateTime dEndDate { get; set; }
 
         [DataMember]
-        public string dStartDate { get; set; }
+        public DateTime dStartDate { get; set; }
 
         [DataMember]
         public string nPercentage { get; set; }

@@ -66,5 +66,20 @@ namespace Model
 
         [DataMember]
         public byte[] pVedioClip { get; set; }
+
+        [DataMember]
+        public string NSelect { get; set; }
+
+        [DataMember]
+        public string Source { get; set; }
+
+        [DataMember]
+        public string cAction { get; set; }
+
+        [DataMember]
+        public string cCheckerRemarks { get; set; }
+
+        [DataMember]
+        public string cStatus { get; set; }
     }
 }

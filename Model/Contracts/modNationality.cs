@@ -7,5 +7,10 @@ namespace Model
     [DataContract]
     public class modNationality
     {
+        [DataMember]
+        public string CSTATE { get; set; }
+
+        [DataMember]
+        public string ReadOnly { get; set; }
     }
 }

@@ -7,5 +7,7 @@ namespace Model
     [DataContract]
     public class modResidentialStatus
     {
+        [DataMember]
+        public string ReadOnly { get; set; }
     }
 }

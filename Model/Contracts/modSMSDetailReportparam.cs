@@ -5,48 +5,132 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class modSMSDetailReportparam
+    public class modSMSDetailReportparam : ModelBase<modSMSDetailReportparam>
     {
-        [DataMember]
-        public int nEntireBranch { get; set; }
+        private int m_nEntireBranch;
 
         [DataMember]
-        public string CountMSgCode { get; set; }
+        public int nEntireBranch
+        {
+            get { return m_nEntireBranch; }
+            set { SetValue(ref m_nEntireBranch, value, "nEntireBranch"); }
+        }
+
+        private string m_CountMSgCode;
 
         [DataMember]
-        public int nEntireClient { get; set; }
+        public string CountMSgCode
+        {
+            get { return m_CountMSgCode; }
+            set { SetValue(ref m_CountMSgCode, value, "CountMSgCode"); }
+        }
+
+        private int m_nEntireClient;
 
         [DataMember]
-        public int nEntireFirm { get; set; }
+        public int nEntireClient
+        {
+            get { return m_nEntireClient; }
+            set { SetValue(ref m_nEntireClient, value, "nEntireClient"); }
+        }
+
+        private int m_nEntireFirm;
 
         [DataMember]
-        public int nEntireMsg { get; set; }
+        public int nEntireFirm
+        {
+            get { return m_nEntireFirm; }
+            set { SetValue(ref m_nEntireFirm, value, "nEntireFirm"); }
+        }
+
+        private int m_nEntireMsg;
 
         [DataMember]
-        public int nEntireregion { get; set; }
+        public int nEntireMsg
+        {
+            get { return m_nEntireMsg; }
+            set { SetValue(ref m_nEntireMsg, value, "nEntireMsg"); }
+        }
+
+        private int m_nEntireregion;
 
         [DataMember]
-        public int nEntirezone { get; set; }
+        public int nEntireregion
+        {
+            get { return m_nEntireregion; }
+            set { SetValue(ref m_nEntireregion, value, "nEntireregion"); }
+        }
+
+        private int m_nEntirezone;
 
         [DataMember]
-        public DateTime FromDate { get; set; }
+        public int nEntirezone
+        {
+            get { return m_nEntirezone; }
+            set { SetValue(ref m_nEntirezone, value, "nEntirezone"); }
+        }
+
+        private DateTime m_FromDate;
 
         [DataMember]
-        public DateTime ToDate { get; set; }
+        public DateTime FromDate
+        {
+            get { return m_FromDate; }
+            set { SetValue(ref m_FromDate, value, "FromDate"); }
+        }
+
+        private DateTime m_ToDate;
 
         [DataMember]
-        public string cFirm { get; set; }
+        public DateTime ToDate
+        {
+            get { return m_ToDate; }
+            set { SetValue(ref m_ToDate, value, "ToDate"); }
+        }
+
+        private string m_cFirm;
 
         [DataMember]
-        public string cMSgCode { get; set; }
+        public string cFirm
+        {
+            get { return m_cFirm; }
+            set { SetValue(ref m_cFirm, value, "cFirm"); }
+        }
+
+        private string m_cMSgCode;
 
         [DataMember]
-        public int OptOption { get; set; }
+        public string cMSgCode
+        {
+            get { return m_cMSgCode; }
+            set { SetValue(ref m_cMSgCode, value, "cMSgCode"); }
+        }
+
+        private int m_OptOption;
 
         [DataMember]
-        public string cFileName { get; set; }
+        public int OptOption
+        {
+            get { return m_OptOption; }
+            set { SetValue(ref m_OptOption, value, "OptOption"); }
+        }
+
+        private string m_cFileName;
 
         [DataMember]
-        public string cZone { get; set; }
+        public string cFileName
+        {
+            get { return m_cFileName; }
+            set { SetValue(ref m_cFileName, value, "cFileName"); }
+        }
+
+        private string m_cZone;
+
+        [DataMember]
+        public string cZone
+        {
+            get { return m_cZone; }
+            set { SetValue(ref m_cZone, value, "cZone"); }
+        }
     }
 }

@@ -39,5 +39,8 @@ namespace Model
 
         [DataMember]
         public string lcCommodityCategory { get; set; }
+
+        [DataMember]
+        public string cExchangecode { get; set; }
     }
 }

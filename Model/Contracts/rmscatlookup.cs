@@ -63,5 +63,20 @@ namespace Model
 
         [DataMember]
         public string NTURNOVERLIMIT { get; set; }
+
+        [DataMember]
+        public string BROKRATE { get; set; }
+
+        [DataMember]
+        public string BROKRS { get; set; }
+
+        [DataMember]
+        public string DSQRS { get; set; }
+
+        [DataMember]
+        public string DSQUARE { get; set; }
+
+        [DataMember]
+        public string ROWID { get; set; }
     }
 }

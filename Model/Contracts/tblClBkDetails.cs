@@ -7,5 +7,13 @@ namespace Model
     [DataContract]
     public class tblClBkDetails
     {
+        [DataMember]
+        public string CBANKACNUMBER { get; set; }
+
+        [DataMember]
+        public string CBANKCODE { get; set; }
+
+        [DataMember]
+        public string CBANKNAME { get; set; }
     }
 }

@@ -66,5 +66,11 @@ namespace Model
 
         [DataMember]
         public string SERIESCODE { get; set; }
+
+        [DataMember]
+        public string DOPENINGDATE { get; set; }
+
+        [DataMember]
+        public string NarrationCode { get; set; }
     }
 }

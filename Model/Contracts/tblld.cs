@@ -21,5 +21,32 @@ namespace Model
 
         [DataMember]
         public string Str4 { get; set; }
+
+        [DataMember]
+        public string CODETYPE { get; set; }
+
+        [DataMember]
+        public string CSEGMENTPERMITTED { get; set; }
+
+        [DataMember]
+        public string OPERATION { get; set; }
+
+        [DataMember]
+        public string Str5 { get; set; }
+
+        [DataMember]
+        public string Str6 { get; set; }
+
+        [DataMember]
+        public string Str7 { get; set; }
+
+        [DataMember]
+        public string Str8 { get; set; }
+
+        [DataMember]
+        public string tcDepository { get; set; }
+
+        [DataMember]
+        public string tcMethod { get; set; }
     }
 }
