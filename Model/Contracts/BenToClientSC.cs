@@ -8,10 +8,10 @@ namespace Model
     public class BenToClientSC
     {
         [DataMember]
-        public double? PERMITQTY { get; set; }
+        public double PERMITQTY { get; set; }
 
         [DataMember]
-        public double PERMITQTYORIG { get; set; }
+        public double? PERMITQTYORIG { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }

@@ -23,7 +23,7 @@ namespace Model
         public string BookType { get; set; }
 
         [DataMember]
-        public decimal Settlement { get; set; }
+        public double Settlement { get; set; }
 
         [DataMember]
         public string GroupCode { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string DrCr { get; set; }
 
         [DataMember]
-        public byte[] bImage { get; set; }
+        public string bImage { get; set; }
 
         [DataMember]
         public string AcCode { get; set; }

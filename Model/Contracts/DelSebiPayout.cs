@@ -23,6 +23,6 @@ namespace Model
         public DateTime icvoucherdate { get; set; }
 
         [DataMember]
-        public decimal insettlement { get; set; }
+        public string insettlement { get; set; }
     }
 }

@@ -92,7 +92,7 @@ namespace Model
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string PERCDIFFERENCESOLD { get; set; }
+        public int PERCDIFFERENCESOLD { get; set; }
 
         [DataMember]
         public string Rowcolor { get; set; }

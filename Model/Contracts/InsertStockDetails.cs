@@ -79,10 +79,10 @@ namespace Model
             set { SetValue(ref m_NRECQTY, value, "NRECQTY"); }
         }
 
-        private decimal m_NSETTLEMENT;
+        private string m_NSETTLEMENT;
 
         [DataMember]
-        public decimal NSETTLEMENT
+        public string NSETTLEMENT
         {
             get { return m_NSETTLEMENT; }
             set { SetValue(ref m_NSETTLEMENT, value, "NSETTLEMENT"); }

@@ -86,7 +86,7 @@ namespace Model
         public double NPRICEDENOMINATOR { get; set; }
 
         [DataMember]
-        public string NPRICENUMERATOR { get; set; }
+        public int NPRICENUMERATOR { get; set; }
 
         [DataMember]
         public string NTRANSACTION { get; set; }

@@ -281,6 +281,6 @@ namespace Model
         public int tnAboveage { get; set; }
 
         [DataMember]
-        public string transactionDate { get; set; }
+        public DateTime transactionDate { get; set; }
     }
 }

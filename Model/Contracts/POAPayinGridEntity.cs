@@ -8,7 +8,7 @@ namespace Model
     public class POAPayinGridEntity
     {
         [DataMember]
-        public double NSTKPICKUP { get; set; }
+        public double? NSTKPICKUP { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }
@@ -41,7 +41,7 @@ namespace Model
         public double NFINBALANCE { get; set; }
 
         [DataMember]
-        public double? NTOTALSHORTAGE { get; set; }
+        public double NTOTALSHORTAGE { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }

@@ -35,6 +35,6 @@ namespace Model
         public double NPERMISSIBLEQTY { get; set; }
 
         [DataMember]
-        public string NTOTALQUANTITY { get; set; }
+        public double NTOTALQUANTITY { get; set; }
     }
 }

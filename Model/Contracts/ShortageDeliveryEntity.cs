@@ -88,10 +88,10 @@ namespace Model
             set { SetValue(ref m_PhysicalFilter, value, "PhysicalFilter"); }
         }
 
-        private decimal m_Settlement;
+        private string m_Settlement;
 
         [DataMember]
-        public decimal Settlement
+        public string Settlement
         {
             get { return m_Settlement; }
             set { SetValue(ref m_Settlement, value, "Settlement"); }

@@ -29,6 +29,6 @@ namespace Model
         public string OPERATION { get; set; }
 
         [DataMember]
-        public decimal VALLAN { get; set; }
+        public double VALLAN { get; set; }
     }
 }

@@ -5,27 +5,69 @@ using System.Runtime.Serialization;
 namespace Model.SystemSupport
 {
     [DataContract]
-    public class modCreateNewFinancialYear
+    public class modCreateNewFinancialYear : ModelBase<modCreateNewFinancialYear>
     {
-        [DataMember]
-        public string CMESSAGE { get; set; }
+        private string m_CMESSAGE;
 
         [DataMember]
-        public string CSERVICENAME { get; set; }
+        public string CMESSAGE
+        {
+            get { return m_CMESSAGE; }
+            set { SetValue(ref m_CMESSAGE, value, "CMESSAGE"); }
+        }
+
+        private string m_CSERVICENAME;
 
         [DataMember]
-        public bool RESULT { get; set; }
+        public string CSERVICENAME
+        {
+            get { return m_CSERVICENAME; }
+            set { SetValue(ref m_CSERVICENAME, value, "CSERVICENAME"); }
+        }
+
+        private bool m_RESULT;
 
         [DataMember]
-        public string CPASSWORD { get; set; }
+        public bool RESULT
+        {
+            get { return m_RESULT; }
+            set { SetValue(ref m_RESULT, value, "RESULT"); }
+        }
+
+        private string m_CPASSWORD;
 
         [DataMember]
-        public string CUSERNAME { get; set; }
+        public string CPASSWORD
+        {
+            get { return m_CPASSWORD; }
+            set { SetValue(ref m_CPASSWORD, value, "CPASSWORD"); }
+        }
+
+        private string m_CUSERNAME;
 
         [DataMember]
-        public bool EXITINGRECROD { get; set; }
+        public string CUSERNAME
+        {
+            get { return m_CUSERNAME; }
+            set { SetValue(ref m_CUSERNAME, value, "CUSERNAME"); }
+        }
+
+        private bool m_EXITINGRECROD;
 
         [DataMember]
-        public string CFAYEAR { get; set; }
+        public bool EXITINGRECROD
+        {
+            get { return m_EXITINGRECROD; }
+            set { SetValue(ref m_EXITINGRECROD, value, "EXITINGRECROD"); }
+        }
+
+        private string m_CFAYEAR;
+
+        [DataMember]
+        public string CFAYEAR
+        {
+            get { return m_CFAYEAR; }
+            set { SetValue(ref m_CFAYEAR, value, "CFAYEAR"); }
+        }
     }
 }
