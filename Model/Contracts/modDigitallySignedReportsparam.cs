@@ -1,0 +1,37 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class modDigitallySignedReportsparam
+    {
+        [DataMember]
+        public DateTime FundDt { get; set; }
+
+        [DataMember]
+        public DateTime Marketratedt { get; set; }
+
+        [DataMember]
+        public DateTime PrvsDt { get; set; }
+
+        [DataMember]
+        public DateTime SqOffDt { get; set; }
+
+        [DataMember]
+        public DateTime VarDt { get; set; }
+
+        [DataMember]
+        public DateTime tBenToPoolDate { get; set; }
+
+        [DataMember]
+        public DateTime tBenToPoolendDate { get; set; }
+
+        [DataMember]
+        public DateTime tminusTrasdate { get; set; }
+
+        [DataMember]
+        public DateTime tplusreceiptdate { get; set; }
+    }
+}
