@@ -14,6 +14,12 @@ namespace TalteTra
     public partial class ExportToExcel
     {
         /// <summary>
+        /// Nothing sets it, so ExportToExl shows the save dialog; a failure to open the file in
+        /// Excel turns it off.
+        /// </summary>
+        static bool openInExcel = false;
+
+        /// <summary>
         /// Builds export text from the visible grid rows and writes it to a file. The file goes to
         /// the path picked in a save dialog, or, when openInExcel is set, to a fixed folder under
         /// the user's documents that Excel then opens. Returns a status text; an empty string means
@@ -553,8 +559,8 @@ namespace TalteTra
                             }
                         }
                         writer.WriteLine("\\par\\pard");
-                        // saveParameters writes after the totals, inside the same writer.
-                        saveParameters(grdData, writer);
+                        // AddCustomSummary writes after the totals, inside the same writer.
+                        AddCustomSummary(grdData, writer);
                         //---------Footer - End -----------show total at the bottom of the form
                         writer.WriteLine(" ");
                         writer.WriteLine("{ " + "\\trowd \\trgaph108 \\trleft0");

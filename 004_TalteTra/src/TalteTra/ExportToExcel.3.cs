@@ -47,11 +47,28 @@ namespace TalteTra
             }
         }
 
+        /// <summary>
+        /// Each grid goes through ExportToExl with its own sheet name, in list order. The first
+        /// result other than "Processed with No Errors" (a cancelled dialog gives "") stops the run
+        /// and is returned.
+        /// </summary>
+        static string ExportGridToExcel(List<GridControl> ListGrid, string _ExcelFileName, List<string> ListsheetNames, string _ReportHeader, string _TelnoFen, string _ColorField, string _ColorSet, string _Version, int _VerticalFreezeColumnNo)
+        {
+            string ErrorMsg = string.Empty;
+            for (int i = 0; i < ListGrid.Count; i++)
+            {
+                ErrorMsg = ExportToExl(ListGrid[i], _ExcelFileName, ListsheetNames[i], _ReportHeader, _TelnoFen, _ColorField, _ColorSet, _Version, _VerticalFreezeColumnNo);
+                if (ErrorMsg != "Processed with No Errors")
+                    break;
+            }
+            return ErrorMsg;
+        }
+
         public static bool ShouldOpenExportedFile()
         {
             // Only a Yes answer returns true. The question and caption come from the DevExpress
             // preview localizer.
-            return DXMessageBox.Show(PreviewLocalizer.GetString(PreviewStringId.Msg_OpenFileQuestion), PreviewLocalizer.GetString(PreviewStringId.Msg_OpenFileQuestionCaption), MessageBoxButton.YesNo, MessageBoxImage.Question) == MessageBoxResult.Yes;
+            return DXMessageBox.Show(PreviewLocalizer.GetString(PreviewStringId.Msg_OpenFileQuestion), PreviewLocalizer.GetString(PreviewStringId.Msg_OpenFileQuestionCaption), MessageBoxButton.YesNo, System.Windows.MessageBoxImage.Question) == MessageBoxResult.Yes;
         }
 
         //Add custom report footer of the grid

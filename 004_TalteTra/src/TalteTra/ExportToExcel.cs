@@ -45,7 +45,7 @@ namespace TalteTra
                         ExportGroupedGridToExcelFormatted(dGrid);
                     }
                     else
-                        exMsg = ExportFormattedDataGrid(dGrid, tsFileName, lcExcelSheetName, lcReportHeader, lcTelnoFen, lcColorField, lcColorSet, lcVersion, lnVerticalFreezeColumnNo);
+                        exMsg = ExportToExl(dGrid, tsFileName, lcExcelSheetName, lcReportHeader, lcTelnoFen, lcColorField, lcColorSet, lcVersion, lnVerticalFreezeColumnNo);
                 }
                 else
                 {
@@ -77,7 +77,7 @@ namespace TalteTra
                         {
                             // This branch passes the name without the time stamp, so a second
                             // export to the same name targets the same file.
-                            exMsg = ExportFormattedDataGrid(dGrid, lcExcelFileName, lcExcelSheetName, lcReportHeader, lcTelnoFen, lcColorField, lcColorSet, lcVersion, lnVerticalFreezeColumnNo);
+                            exMsg = ExportToExl(dGrid, lcExcelFileName, lcExcelSheetName, lcReportHeader, lcTelnoFen, lcColorField, lcColorSet, lcVersion, lnVerticalFreezeColumnNo);
                             if (!string.IsNullOrWhiteSpace(exMsg))
                                 MessageHelper.Show(exMsg, "Is Master Grid", ctrl);
                         }

@@ -43,9 +43,6 @@ namespace AppControls
         public void SetReportCode(string _ReportCode)
         { GridView.ReportCode = _ReportCode; }
         #endregion Methods
-    }
-    public partial class SearchBox: DXWindow, IDisposable
-    {
         private String vFieldHeader;
         public String FieldHeader
         {
