@@ -1,4 +1,4 @@
-using LD.Models;
+using Model;
 using System;
 using System.Collections.Generic;
 using System.IO;

@@ -6,7 +6,7 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
-using LD.Model;
+using Model;
 using System;
 using System.Linq;
 using System.Windows;

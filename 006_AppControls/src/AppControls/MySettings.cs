@@ -1,5 +1,5 @@
 using DevExpress.Xpf.Grid;
-using LD.Models;
+using Model;
 using System;
 using System.Collections.Generic;
 using System.Windows;

@@ -15,7 +15,7 @@ using System.Windows.Media.Animation;
 
 namespace AppControls
 {
-    public partial class PrintPopup : Common.BaseDXWindow, IComponentConnector
+    public partial class PrintPopup : BaseDXWindow, IComponentConnector
     {
         #region "Event"
 

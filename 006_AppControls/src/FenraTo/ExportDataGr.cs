@@ -10,7 +10,7 @@ using System.Drawing;
 using System.Diagnostics;
 using System.Windows.Threading;
 using Microsoft.Win32;
-using LD.Model;
+using Model;
 using System.IO;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.Printing;
