@@ -8,25 +8,25 @@ namespace Model
     public class ActualSettlementReportParam
     {
         [DataMember]
-        public string DTRANDATE { get; set; }
+        public DateTime DTRANDATE { get; set; }
 
         [DataMember]
-        public string NTEMPDEPOSITEEXCHANGE { get; set; }
+        public double NTEMPDEPOSITEEXCHANGE { get; set; }
 
         [DataMember]
-        public string NTEMPDEPOSITEFUND { get; set; }
+        public double NTEMPDEPOSITEFUND { get; set; }
 
         [DataMember]
-        public string DMARKETDATE { get; set; }
+        public DateTime DMARKETDATE { get; set; }
 
         [DataMember]
         public string NTOTAL1 { get; set; }
 
         [DataMember]
-        public string NDEPOSITEEXCHANGE { get; set; }
+        public double NDEPOSITEEXCHANGE { get; set; }
 
         [DataMember]
-        public string NDEPOSITEFUND { get; set; }
+        public double NDEPOSITEFUND { get; set; }
 
         [DataMember]
         public string NBENVALUE { get; set; }
@@ -35,7 +35,7 @@ namespace Model
         public string NCLRCLIENTBANKBAL { get; set; }
 
         [DataMember]
-        public string NTOTAL2 { get; set; }
+        public int NTOTAL2 { get; set; }
 
         [DataMember]
         public string NTOTALCREDITOR { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class CentralKycDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string CCoraddressproofcodeFH { get; set; }
@@ -107,7 +107,7 @@ namespace Model
         public string UidaadharSH { get; set; }
 
         [DataMember]
-        public string dtdeclaration { get; set; }
+        public DateTime dtdeclaration { get; set; }
 
         [DataMember]
         public string CfatherhusbandnameFH { get; set; }

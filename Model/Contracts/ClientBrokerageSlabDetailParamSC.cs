@@ -8,7 +8,7 @@ namespace Model
     public class ClientBrokerageSlabDetailParamSC
     {
         [DataMember]
-        public string NENTIREBOOKTYPE { get; set; }
+        public int NENTIREBOOKTYPE { get; set; }
 
         [DataMember]
         public string CBRANCHFILTER { get; set; }
@@ -20,13 +20,13 @@ namespace Model
         public string CPRODUCTNAME { get; set; }
 
         [DataMember]
-        public string NENTIREEXCHANGE { get; set; }
+        public int NENTIREEXCHANGE { get; set; }
 
         [DataMember]
-        public string NENTIREPRODUCT { get; set; }
+        public int NENTIREPRODUCT { get; set; }
 
         [DataMember]
-        public string OptOption { get; set; }
+        public int OptOption { get; set; }
 
         [DataMember]
         public string CBOOKNAME { get; set; }
@@ -38,22 +38,22 @@ namespace Model
         public string CZONEFILTER { get; set; }
 
         [DataMember]
-        public string NENTIREBRANCH { get; set; }
+        public int NENTIREBRANCH { get; set; }
 
         [DataMember]
-        public string NENTIREREGION { get; set; }
+        public int NENTIREREGION { get; set; }
 
         [DataMember]
-        public string NENTIREZONE { get; set; }
+        public int NENTIREZONE { get; set; }
 
         [DataMember]
         public string CFIRMFILTER { get; set; }
 
         [DataMember]
-        public string DENDDATE { get; set; }
+        public DateTime DENDDATE { get; set; }
 
         [DataMember]
-        public string DSTARTDATE { get; set; }
+        public DateTime DSTARTDATE { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string CEXCHCODE { get; set; }
 
         [DataMember]
-        public string DDTOFTRAN { get; set; }
+        public DateTime? DDTOFTRAN { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }
@@ -35,13 +35,13 @@ namespace Model
         public string CRECDEPOSITORY { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string NRECQTY { get; set; }
+        public double? NRECQTY { get; set; }
 
         [DataMember]
-        public string NTRANSACTION { get; set; }
+        public long NTRANSACTION { get; set; }
 
         [DataMember]
         public string CEXCHOPERATION { get; set; }

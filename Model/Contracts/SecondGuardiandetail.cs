@@ -8,10 +8,10 @@ namespace Model
     public class SecondGuardiandetail
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string c2ndgudianaddress1 { get; set; }

@@ -11,15 +11,15 @@ namespace Model
         public string cChargeCode { get; set; }
 
         [DataMember]
-        public string nInitialMargin { get; set; }
+        public bool nInitialMargin { get; set; }
 
         [DataMember]
-        public string nMTMMargin { get; set; }
+        public bool nMTMMargin { get; set; }
 
         [DataMember]
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public long NROWNUMBER { get; set; }
     }
 }

@@ -8,13 +8,13 @@ namespace Model
     public class ThirdGuardiandetails
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string c3rdgudianname { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string c3rdgudianaddress1 { get; set; }
@@ -47,7 +47,7 @@ namespace Model
         public string c3rdgudiantel3 { get; set; }
 
         [DataMember]
-        public string C3rdguardianpincode { get; set; }
+        public int C3rdguardianpincode { get; set; }
 
         [DataMember]
         public string C3rdguardianprefix { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string FromBranch { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string BankCode { get; set; }
@@ -23,7 +23,7 @@ namespace Model
         public string ToBranch { get; set; }
 
         [DataMember]
-        public string ValidityDate { get; set; }
+        public DateTime ValidityDate { get; set; }
 
         [DataMember]
         public string BankName { get; set; }

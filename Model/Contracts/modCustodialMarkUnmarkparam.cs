@@ -8,10 +8,10 @@ namespace Model
     public class modCustodialMarkUnmarkparam
     {
         [DataMember]
-        public string Trasdt { get; set; }
+        public DateTime? Trasdt { get; set; }
 
         [DataMember]
-        public string tnAngleselection { get; set; }
+        public int tnAngleselection { get; set; }
 
         [DataMember]
         public string ClientCode { get; set; }

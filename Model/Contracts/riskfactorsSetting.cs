@@ -11,16 +11,16 @@ namespace Model
         public string DateSetting { get; set; }
 
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
-        public string nchkAccruedInterest { get; set; }
+        public bool nchkAccruedInterest { get; set; }
 
         [DataMember]
-        public string nchkEntireExchange { get; set; }
+        public bool nchkEntireExchange { get; set; }
 
         [DataMember]
-        public string nchkEntireFirmnumber { get; set; }
+        public bool nchkEntireFirmnumber { get; set; }
 
         [DataMember]
         public string cboSelectionCriteria { get; set; }
@@ -50,15 +50,15 @@ namespace Model
         public string tcFirmnumber { get; set; }
 
         [DataMember]
-        public string tnHaircut { get; set; }
+        public double tnHaircut { get; set; }
 
         [DataMember]
-        public string tnProfitpercentage { get; set; }
+        public double tnProfitpercentage { get; set; }
 
         [DataMember]
-        public string tnlosspercentage { get; set; }
+        public double tnlosspercentage { get; set; }
 
         [DataMember]
-        public string tnspinage { get; set; }
+        public decimal tnspinage { get; set; }
     }
 }
