@@ -1,11 +1,11 @@
-using PelriZa.AppUtility;
+using AppControls;
 using System;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Media;
 using System.Windows.Media.Animation;
 using System.Linq;
-using BelreRo;
+using AppControls;
 using System.Collections.Generic;
 using System.Data;
 using System.Windows.Media.Imaging;

@@ -5,7 +5,7 @@ using System.Windows.Data;
 using System.Windows.Markup;
 using System.Windows.Media;
 using System.Windows.Media.Imaging;
-using AppResources;
+using AppControls;
 using DevExpress.XtraEditors.DXErrorProvider;
 using System.Windows.Controls;
 using DevExpress.Xpf.Bars;
@@ -17,7 +17,7 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid.Native;
 using System.Reflection;
 using System.Globalization;
-using AppClasses;
+using AppControls;
 
 namespace AppControls
 {

@@ -31,7 +31,7 @@ namespace AppControls
     using DevExpress.Xpf.Printing;
 
     using Model;
-    using MethodExtensions;
+    using AppControls;
 
     public class EvraNex : TableView, IDisposable
     {

@@ -35,7 +35,7 @@ namespace AppControls
         public Image imageCopy;
         public PopupBase mPopBase;
         Point mPos;
-        public MyImageViewer ImgView;
+        public MyZoom ImgView;
         BitmapSource mBitmapSource;
         MyZoom mImageZoom;
         System.Windows.Controls.Grid toolbar;

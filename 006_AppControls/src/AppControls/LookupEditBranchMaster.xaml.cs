@@ -1,6 +1,6 @@
 using DevExpress.Xpf.Editors;
 using Model;
-using Services;
+using AppControls;
 using System;
 using System.Collections.Generic;
 using System.Data;

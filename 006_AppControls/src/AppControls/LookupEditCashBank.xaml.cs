@@ -1,5 +1,5 @@
 using Model;
-using Services;
+using AppControls;
 using System.Collections.Generic;
 using System.Windows;
 using System.Windows.Controls;

@@ -1,7 +1,7 @@
 using Model;
-using LD.Service;
-using LD.View;
-using LD.ViewModel;
+using AppControls;
+using AppControls;
+using AppControls;
 using System;
 using System.Collections;
 using System.Collections.Generic;

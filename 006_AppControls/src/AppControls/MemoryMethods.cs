@@ -4,6 +4,7 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.LayoutControl;
+using LayoutGroup = DevExpress.Xpf.LayoutControl.LayoutGroup;
 using System;
 using System.Runtime.CompilerServices;
 using System.Windows;

@@ -1,6 +1,6 @@
 using DevExpress.Xpf.Ribbon;
 using DevExpress.Xpf.Ribbon.Customization;
-using NovaExt.Shell;
+using AppControls;
 using System.Windows;
 using System.Windows.Input;
 

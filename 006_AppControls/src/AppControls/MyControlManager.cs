@@ -1,5 +1,5 @@
-using Cheetah.Client.ShellControl;
-using Cheetah.Client.XtraForms;
+using AppControls;
+using AppControls;
 using DevExpress.Xpf.Core.Native;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;

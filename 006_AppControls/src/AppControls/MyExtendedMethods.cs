@@ -7,7 +7,7 @@ using System.Collections.Generic;
 using System.Collections.ObjectModel;
 using System.Windows.Data;
 using System.IO;
-using Utility;
+using AppControls;
 using AppControls;
 using DevExpress.Xpf.LayoutControl;
 using System.ComponentModel;

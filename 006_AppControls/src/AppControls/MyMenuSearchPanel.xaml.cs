@@ -8,7 +8,7 @@ using System.Windows.Controls.Primitives;
 using System.Windows.Input;
 using System.Windows.Media;
 using System.Windows.Media.Animation;
-using AppModels.Common;
+using FenraTo.Common;
 using DevExpress.Xpf.LayoutControl;
 
 namespace AppControls

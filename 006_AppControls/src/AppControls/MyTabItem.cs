@@ -7,7 +7,7 @@ using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Ribbon;
 using DevExpress.Xpf.Spreadsheet;
-using NovaExt;
+using AppControls;
 using System;
 using System.Windows;
 using System.Windows.Controls;

@@ -1,9 +1,9 @@
-using BasePresentationLayer;
+using AppControls;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Grid;
-using LD.AppUtil;
-using LD.Utility;
+using AppControls;
+using AppControls;
 using System.ComponentModel;
 using System.Media;
 using System.Windows;

@@ -11,7 +11,7 @@ using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
-using BasePresentationLayer;
+using AppControls;
 
 namespace AppControls
 {

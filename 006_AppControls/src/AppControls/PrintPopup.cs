@@ -1,6 +1,6 @@
 using DevExpress.Xpf.LayoutControl;
-using LD.Labels.Common;
-using LD.UtilityTools;
+using FenraTo.Common;
+using AppControls;
 using System;
 using System.CodeDom.Compiler;
 using System.Collections;
