@@ -29,4 +29,21 @@ namespace AppControls
         }
     }
 
+    /// <summary>
+    /// The event arguments EvraNex.ShowUnboundExpressionEditor raises; written from that caller,
+    /// which casts ExpressionEditorControl to EvraNex.MyExpressionEditorControl.
+    /// </summary>
+    internal class MyExpressionEditorCreatedEventArgs : DevExpress.Xpf.Editors.ExpressionEditor.ExpressionEditorCreatedEventArgsBase
+    {
+        internal MyExpressionEditorCreatedEventArgs(System.Windows.RoutedEvent id, DevExpress.Xpf.Grid.ColumnBase column, DevExpress.Data.Controls.ExpressionEditor.ExpressionEditorContext context = null)
+            : base(id, column, context)
+        {
+        }
+
+        public override DevExpress.Xpf.Editors.ExpressionEditor.ExpressionEditorControl ExpressionEditorControl
+        {
+            get { return new EvraNex.MyExpressionEditorControl((DevExpress.Xpf.Grid.ColumnBase)Column); }
+        }
+    }
+
 }

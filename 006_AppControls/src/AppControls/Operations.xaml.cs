@@ -1763,7 +1763,7 @@ namespace AppControls
 		{
 			ButtonSettings temp = (ButtonSettings)((Button)sender).DataContext;
 			if (!temp.IsEnabled)
-				temp.ImageSource();
+				temp.GetImageSource();
 		}
 
 		private void Button_MouseEnter(object sender, MouseEventArgs e)

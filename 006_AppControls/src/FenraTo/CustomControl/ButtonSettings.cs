@@ -177,5 +177,13 @@ namespace FenraTo.CustomControl
            
                 Gylph =   MySettings.GetImageSource(Name);
         }
+
+        /// <summary>
+        /// ButtonCollection calls this before it sets ToolTip and ButtonShortCut; the source holds
+        /// no body for it, and those two properties need nothing more to be set.
+        /// </summary>
+        internal void CreateToolTipProperty()
+        {
+        }
     }
 }
