@@ -1,6 +1,8 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
 using AppControls;
+using DevExpress.Xpf.Controls;
 using Xunit;
 
 namespace CsTests
@@ -57,6 +59,64 @@ namespace CsTests
             string comment = "mail " + Guid.NewGuid();
             Assert.True(AppErrorWriter.WriteContent(comment, "user5", true));
             Assert.Contains("Comment: " + comment, File.ReadAllText(LogFile("EmailLog")));
+        }
+            [Fact]
+        public void ControlSettings_UpdateMySourceStartsFalseThenToggles()
+        {
+            var settings = new ControlSettings();
+            var raised = new List<string>();
+            settings.PropertyChanged += (s, e) => raised.Add(e.PropertyName);
+            settings.UpdateMySource();
+            Assert.False(settings.UpdateSource.Value);
+            settings.UpdateMySource();
+            Assert.True(settings.UpdateSource.Value);
+            Assert.Equal(new[] { "UpdateSource", "UpdateSource" }, raised);
+        }
+
+        [Fact]
+        public void ControlSettings_ClearMyFieldsStartsFalseThenToggles()
+        {
+            var settings = new ControlSettings();
+            settings.ClearMyFields();
+            Assert.False(settings.ClearFields.Value);
+            settings.ClearMyFields();
+            Assert.True(settings.ClearFields.Value);
+        }
+
+        [Fact]
+        public void ItemInfo_ProgressOfExactlyHundredIsUploaded()
+        {
+            var item = new ItemInfo("a.txt", new MemoryStream(new byte[] { 1, 2, 3 }));
+            item.Progress = 100;
+            Assert.Equal(UploadDataState.Uploaded, item.State);
+            item.Progress = 101;
+            Assert.Equal(UploadDataState.Uploading, item.State);
+        }
+
+        [Fact]
+        public void ItemInfo_FileStreamGivesSizeAndFullName()
+        {
+            string path = Path.GetTempFileName();
+            File.WriteAllBytes(path, new byte[] { 1, 2, 3, 4 });
+            using (var stream = new FileStream(path, FileMode.Open))
+            {
+                var item = new ItemInfo("b.txt", stream);
+                Assert.Equal(4, item.Size);
+                Assert.Equal(stream.Name, item.FullFileName);
+            }
+            File.Delete(path);
+        }
+
+        [Fact]
+        public void ItemInfo_DisposeClosesTheStreamAndResetsState()
+        {
+            var stream = new MemoryStream(new byte[] { 1 });
+            var item = new ItemInfo("c.txt", stream);
+            item.Progress = 100;
+            item.Dispose();
+            Assert.Equal(UploadDataState.Normal, item.State);
+            Assert.Null(item.Stream);
+            Assert.False(stream.CanRead);
         }
     }
 }
