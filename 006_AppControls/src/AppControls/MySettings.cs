@@ -17,6 +17,12 @@ namespace AppControls
         public static string CallingAssembly = string.Empty;
         public static bool ViewOnly = false;
         public static string FolderNameImages = string.Empty;
+        /// <summary>
+        /// Prefix of the popup icons (MyControlPopUp) and folder of the bundled fonts
+        /// (ApplicationSettings.FontFamilies); the source sets neither.
+        /// </summary>
+        public static string icons = string.Empty;
+        public static string fontDirectory = string.Empty;
 
 
 
