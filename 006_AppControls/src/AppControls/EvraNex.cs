@@ -77,7 +77,7 @@ namespace AppControls
 
         public byte[] TempSource;
 
-        private SaveFileDialog saveFileDialogReport;
+        private Microsoft.Win32.SaveFileDialog saveFileDialogReport;
 
         private PreviewKeyDownEventHandlerView previewKeyDownView;
 
@@ -125,7 +125,7 @@ namespace AppControls
             prevHeaderTemplate = null;
             DisposReq = true;
             excelPrintableControlLink = null;
-            saveFileDialogReport = new SaveFileDialog();
+            saveFileDialogReport = new Microsoft.Win32.SaveFileDialog();
             // Skipped in the designer
             if (DesignerProperties.GetIsInDesignMode(this))
             {
