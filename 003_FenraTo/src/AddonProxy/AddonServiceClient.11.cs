@@ -18,7 +18,7 @@ namespace FenraTo.AddonProxy {
         /// same dispatcher, so the event is raised on that dispatcher's thread, in a later pass
         /// than the work itself.
         /// </summary>
-        public void PaymentRequest_Britevan_ClientListAsync(string tcMainstring, object userState) {
+        public void PaymentRequest_Britevan_ClientListAsync(string tcMainstring, object userState = null) {
             // The SendOrPostCallback is created once, on the first call, and reused after that.
             // The dispatch below goes through Dispatcher.BeginInvoke instead of this callback.
             if ((this.PaymentRequest_Britevan_ClientListOperationCompleted == null)) {
@@ -71,7 +71,7 @@ namespace FenraTo.AddonProxy {
             this.PaymentRequest_BritevanAsync(tcClientCode, tnIntraday, IncludeMarginAc, null);
         }
 
-        public void PaymentRequest_BritevanAsync(string tcClientCode, int tnIntraday, int IncludeMarginAc, object userState) {
+        public void PaymentRequest_BritevanAsync(string tcClientCode, int tnIntraday, int IncludeMarginAc, object userState = null) {
             if ((this.PaymentRequest_BritevanOperationCompleted == null)) {
                 this.PaymentRequest_BritevanOperationCompleted = new System.Threading.SendOrPostCallback(this.OnPaymentRequest_BritevanOperationCompleted);
             }
@@ -112,7 +112,7 @@ namespace FenraTo.AddonProxy {
             this.ExecYearSpanreverseAsync(vGetOffDeCrExeParm, _lstSettel, null);
         }
 
-        public void ExecYearSpanreverseAsync(Model.OffDeCrExeParm vGetOffDeCrExeParm, System.Collections.Generic.List<Model.getSettlementMaster> _lstSettel, object userState) {
+        public void ExecYearSpanreverseAsync(Model.OffDeCrExeParm vGetOffDeCrExeParm, System.Collections.Generic.List<Model.getSettlementMaster> _lstSettel, object userState = null) {
             if ((this.ExecYearSpanreverseOperationCompleted == null)) {
                 this.ExecYearSpanreverseOperationCompleted = new System.Threading.SendOrPostCallback(this.OnExecYearSpanreverseOperationCompleted);
             }
@@ -150,7 +150,7 @@ namespace FenraTo.AddonProxy {
             this.getChqRetDetailsAsync(param, null);
         }
 
-        public void getChqRetDetailsAsync(Model.modChqRetDetailsparam param, object userState) {
+        public void getChqRetDetailsAsync(Model.modChqRetDetailsparam param, object userState = null) {
             if ((this.getChqRetDetailsOperationCompleted == null)) {
                 this.getChqRetDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetChqRetDetailsOperationCompleted);
             }
@@ -181,7 +181,7 @@ namespace FenraTo.AddonProxy {
             this.getStatusMemoDetailsAsync(null);
         }
 
-        public void getStatusMemoDetailsAsync(object userState) {
+        public void getStatusMemoDetailsAsync(object userState = null) {
             if ((this.getStatusMemoDetailsOperationCompleted == null)) {
                 this.getStatusMemoDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetStatusMemoDetailsOperationCompleted);
             }
@@ -220,7 +220,7 @@ namespace FenraTo.AddonProxy {
             this.SaveChqRetDetailsAsync(list, param, null);
         }
 
-        public void SaveChqRetDetailsAsync(System.Collections.Generic.List<Model.modChqRetDetails> list, Model.modChqRetDetailsparam param, object userState) {
+        public void SaveChqRetDetailsAsync(System.Collections.Generic.List<Model.modChqRetDetails> list, Model.modChqRetDetailsparam param, object userState = null) {
             if ((this.SaveChqRetDetailsOperationCompleted == null)) {
                 this.SaveChqRetDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OnSaveChqRetDetailsOperationCompleted);
             }
@@ -252,7 +252,7 @@ namespace FenraTo.AddonProxy {
             this.getLastRowCboxAsync(null);
         }
 
-        public void getLastRowCboxAsync(object userState) {
+        public void getLastRowCboxAsync(object userState = null) {
             if ((this.getLastRowCboxOperationCompleted == null)) {
                 this.getLastRowCboxOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetLastRowCboxOperationCompleted);
             }
@@ -283,7 +283,7 @@ namespace FenraTo.AddonProxy {
             this.getChqRetAuditDetailsAsync(param, null);
         }
 
-        public void getChqRetAuditDetailsAsync(Model.modChqRetDetailsparam param, object userState) {
+        public void getChqRetAuditDetailsAsync(Model.modChqRetDetailsparam param, object userState = null) {
             if ((this.getChqRetAuditDetailsOperationCompleted == null)) {
                 this.getChqRetAuditDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetChqRetAuditDetailsOperationCompleted);
             }
@@ -318,7 +318,7 @@ namespace FenraTo.AddonProxy {
             this.getImportClientMasterAsync(tcFilename, tnEmailstatus, tcBendpcode, tcBendpid, tcTotalRec, tcSucessRec, tcRecPrec, null);
         }
 
-        public void getImportClientMasterAsync(string tcFilename, int tnEmailstatus, string tcBendpcode, string tcBendpid, int tcTotalRec, int tcSucessRec, decimal tcRecPrec, object userState) {
+        public void getImportClientMasterAsync(string tcFilename, int tnEmailstatus, string tcBendpcode, string tcBendpid, int tcTotalRec, int tcSucessRec, decimal tcRecPrec, object userState = null) {
             if ((this.getImportClientMasterOperationCompleted == null)) {
                 this.getImportClientMasterOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetImportClientMasterOperationCompleted);
             }
@@ -354,7 +354,7 @@ namespace FenraTo.AddonProxy {
             this.GetDpMasterAsync(vRecordnumber, AllRecords, tcOptiontype, null);
         }
 
-        public void GetDpMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype, object userState) {
+        public void GetDpMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype, object userState = null) {
             if ((this.GetDpMasterOperationCompleted == null)) {
                 this.GetDpMasterOperationCompleted = new System.Threading.SendOrPostCallback(this.OnGetDpMasterOperationCompleted);
             }
@@ -397,7 +397,7 @@ namespace FenraTo.AddonProxy {
             this.getBasketBreakupAsync(lstBasketBreakUp, OptionName, null);
         }
 
-        public void getBasketBreakupAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, DateTime OptionName, object userState) {
+        public void getBasketBreakupAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, DateTime OptionName, object userState = null) {
             if ((this.getBasketBreakupOperationCompleted == null)) {
                 this.getBasketBreakupOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetBasketBreakupOperationCompleted);
             }
@@ -428,7 +428,7 @@ namespace FenraTo.AddonProxy {
             this.getExchangeDetailsWithBookTypeAsync(null);
         }
 
-        public void getExchangeDetailsWithBookTypeAsync(object userState) {
+        public void getExchangeDetailsWithBookTypeAsync(object userState = null) {
             if ((this.getExchangeDetailsWithBookTypeOperationCompleted == null)) {
                 this.getExchangeDetailsWithBookTypeOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetExchangeDetailsWithBookTypeOperationCompleted);
             }
@@ -460,7 +460,7 @@ namespace FenraTo.AddonProxy {
             this.UnMarkBankReconAsync(lstUnMarkBankReco, OptionName, null);
         }
 
-        public void UnMarkBankReconAsync(System.Collections.Generic.List<Model.UnMarkBankReconData> lstUnMarkBankReco, string OptionName, object userState) {
+        public void UnMarkBankReconAsync(System.Collections.Generic.List<Model.UnMarkBankReconData> lstUnMarkBankReco, string OptionName, object userState = null) {
             if ((this.UnMarkBankReconOperationCompleted == null)) {
                 this.UnMarkBankReconOperationCompleted = new System.Threading.SendOrPostCallback(this.OnUnMarkBankReconOperationCompleted);
             }
@@ -493,7 +493,7 @@ namespace FenraTo.AddonProxy {
             this.getstockexhcangecodeAsync(tcOperationtype, null);
         }
 
-        public void getstockexhcangecodeAsync(string tcOperationtype, object userState) {
+        public void getstockexhcangecodeAsync(string tcOperationtype, object userState = null) {
             if ((this.getstockexhcangecodeOperationCompleted == null)) {
                 this.getstockexhcangecodeOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetstockexhcangecodeOperationCompleted);
             }
@@ -524,7 +524,7 @@ namespace FenraTo.AddonProxy {
             this.UpdateBankRecoVoucherDateAsync(objBankRecoVoucherDateRequestSC, null);
         }
 
-        public void UpdateBankRecoVoucherDateAsync(Model.BankRecoVoucherDateRequestSC objBankRecoVoucherDateRequestSC, object userState) {
+        public void UpdateBankRecoVoucherDateAsync(Model.BankRecoVoucherDateRequestSC objBankRecoVoucherDateRequestSC, object userState = null) {
             if ((this.UpdateBankRecoVoucherDateOperationCompleted == null)) {
                 this.UpdateBankRecoVoucherDateOperationCompleted = new System.Threading.SendOrPostCallback(this.OnUpdateBankRecoVoucherDateOperationCompleted);
             }
@@ -560,7 +560,7 @@ namespace FenraTo.AddonProxy {
         /// <summary>
         /// All six arguments are forwarded in the same order to both branches.
         /// </summary>
-        public void getSettlementMasterAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, DateTime tdTransactiondate, object userState) {
+        public void getSettlementMasterAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, DateTime tdTransactiondate, object userState = null) {
             if ((this.getSettlementMasterOperationCompleted == null)) {
                 this.getSettlementMasterOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetSettlementMasterOperationCompleted);
             }
@@ -593,7 +593,7 @@ namespace FenraTo.AddonProxy {
             this.getSpanPenaltyMastersAsync(null);
         }
 
-        public void getSpanPenaltyMastersAsync(object userState) {
+        public void getSpanPenaltyMastersAsync(object userState = null) {
             if ((this.getSpanPenaltyMastersOperationCompleted == null)) {
                 this.getSpanPenaltyMastersOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetSpanPenaltyMastersOperationCompleted);
             }
@@ -626,7 +626,7 @@ namespace FenraTo.AddonProxy {
             this.UpdateSpanPenaltyAsync(objSpanPenaltyJVRequest, dtTransDate, strOptionName, null);
         }
 
-        public void UpdateSpanPenaltyAsync(Model.SpanPenaltyJVRequestSC objSpanPenaltyJVRequest, DateTime dtTransDate, string strOptionName, object userState) {
+        public void UpdateSpanPenaltyAsync(Model.SpanPenaltyJVRequestSC objSpanPenaltyJVRequest, DateTime dtTransDate, string strOptionName, object userState = null) {
             if ((this.UpdateSpanPenaltyOperationCompleted == null)) {
                 this.UpdateSpanPenaltyOperationCompleted = new System.Threading.SendOrPostCallback(this.OnUpdateSpanPenaltyOperationCompleted);
             }
@@ -661,7 +661,7 @@ namespace FenraTo.AddonProxy {
             this.getAccountDetailsAsync(objAccountDetailsReq, AccountType, null);
         }
 
-        public void getAccountDetailsAsync(Model.AccountDetailsReqParams objAccountDetailsReq, string AccountType, object userState) {
+        public void getAccountDetailsAsync(Model.AccountDetailsReqParams objAccountDetailsReq, string AccountType, object userState = null) {
             if ((this.getAccountDetailsOperationCompleted == null)) {
                 this.getAccountDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetAccountDetailsOperationCompleted);
             }
@@ -692,7 +692,7 @@ namespace FenraTo.AddonProxy {
             this.VerifyDetailsAsync(objVerificationReq, null);
         }
 
-        public void VerifyDetailsAsync(Model.Form10DBVerificationRequestSC objVerificationReq, object userState) {
+        public void VerifyDetailsAsync(Model.Form10DBVerificationRequestSC objVerificationReq, object userState = null) {
             if ((this.VerifyDetailsOperationCompleted == null)) {
                 this.VerifyDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OnVerifyDetailsOperationCompleted);
             }
@@ -728,7 +728,7 @@ namespace FenraTo.AddonProxy {
             this.GetFirmMasterAsync(lcException, null);
         }
 
-        public void GetFirmMasterAsync(string lcException, object userState) {
+        public void GetFirmMasterAsync(string lcException, object userState = null) {
             if ((this.GetFirmMasterOperationCompleted == null)) {
                 this.GetFirmMasterOperationCompleted = new System.Threading.SendOrPostCallback(this.OnGetFirmMasterOperationCompleted);
             }

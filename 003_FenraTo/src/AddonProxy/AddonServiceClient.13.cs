@@ -15,7 +15,7 @@ namespace FenraTo.AddonProxy {
         public void UpdateHRTEntryDetailsAsync(Model.GlobalOffsetMasterParam vGlobalOffsetMaster, string useraction) {
             base.Channel.UpdateHRTEntryDetailsAsync(vGlobalOffsetMaster, useraction);
         }
-        public string UpdateHRTEntryDetailsAsync(Model.GlobalOffsetMasterParam vGlobalOffsetMaster, string useraction, object userState) {
+        public string UpdateHRTEntryDetailsAsync(Model.GlobalOffsetMasterParam vGlobalOffsetMaster, string useraction, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -55,7 +55,7 @@ namespace FenraTo.AddonProxy {
         public void InsertAutoDetailsAsync(System.Collections.Generic.List<Model.ModelValtetoScheduler> lstDetails) {
             base.Channel.InsertAutoDetailsAsync(lstDetails);
         }
-        public string InsertAutoDetailsAsync(System.Collections.Generic.List<Model.ModelValtetoScheduler> lstDetails, object userState) {
+        public string InsertAutoDetailsAsync(System.Collections.Generic.List<Model.ModelValtetoScheduler> lstDetails, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -95,7 +95,7 @@ namespace FenraTo.AddonProxy {
         public void GetHirerchyDetailsAsync() {
             base.Channel.GetHirerchyDetailsAsync();
         }
-        public string GetHirerchyDetailsAsync(object userState) {
+        public string GetHirerchyDetailsAsync(object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -135,7 +135,7 @@ namespace FenraTo.AddonProxy {
         public void AddHirerchyMasterAsync(Model.ModHirerchyMaster param) {
             base.Channel.AddHirerchyMasterAsync(param);
         }
-        public string AddHirerchyMasterAsync(Model.ModHirerchyMaster param, object userState) {
+        public string AddHirerchyMasterAsync(Model.ModHirerchyMaster param, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -175,7 +175,7 @@ namespace FenraTo.AddonProxy {
         public void GetHierarchy_DataAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string OptionType) {
             base.Channel.GetHierarchy_DataAsync(vRecordnumber, AllRecords, OptionType);
         }
-        public string GetHierarchy_DataAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string OptionType, object userState) {
+        public string GetHierarchy_DataAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string OptionType, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     int vCount;
@@ -219,7 +219,7 @@ namespace FenraTo.AddonProxy {
         public void HierarchyExcelDetAsync(string tcSearchKey, string tcsubstring) {
             base.Channel.HierarchyExcelDetAsync(tcSearchKey, tcsubstring);
         }
-        public string HierarchyExcelDetAsync(string tcSearchKey, string tcsubstring, object userState) {
+        public string HierarchyExcelDetAsync(string tcSearchKey, string tcsubstring, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -259,7 +259,7 @@ namespace FenraTo.AddonProxy {
         public void SaveDataAsync(Model.ModFEPreferenceDetails mTempSetting, string UserAction) {
             base.Channel.SaveDataAsync(mTempSetting, UserAction);
         }
-        public string SaveDataAsync(Model.ModFEPreferenceDetails mTempSetting, string UserAction, object userState) {
+        public string SaveDataAsync(Model.ModFEPreferenceDetails mTempSetting, string UserAction, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -299,7 +299,7 @@ namespace FenraTo.AddonProxy {
         public void GetFrontendTempDataAsync() {
             base.Channel.GetFrontendTempDataAsync();
         }
-        public string GetFrontendTempDataAsync(object userState) {
+        public string GetFrontendTempDataAsync(object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -339,7 +339,7 @@ namespace FenraTo.AddonProxy {
         public void getMasterDataAsync() {
             base.Channel.getMasterDataAsync();
         }
-        public string getMasterDataAsync(object userState) {
+        public string getMasterDataAsync(object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -379,7 +379,7 @@ namespace FenraTo.AddonProxy {
         public void getKycDocAsync(string ClientCode, string FileType) {
             base.Channel.getKycDocAsync(ClientCode, FileType);
         }
-        public string getKycDocAsync(string ClientCode, string FileType, object userState) {
+        public string getKycDocAsync(string ClientCode, string FileType, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -419,7 +419,7 @@ namespace FenraTo.AddonProxy {
         public void getExchfilenameAsync(string tcExchange, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, int tnSettlement) {
             base.Channel.getExchfilenameAsync(tcExchange, tdTransactiondate, tcFileType, tcBooktypecode, tcBankcode, tcBankfileformat, tnSettlement);
         }
-        public string getExchfilenameAsync(string tcExchange, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, int tnSettlement, object userState) {
+        public string getExchfilenameAsync(string tcExchange, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, int tnSettlement, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     string tcFileFormat;
@@ -462,7 +462,7 @@ namespace FenraTo.AddonProxy {
         public void getCanclibankAsync(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt) {
             base.Channel.getCanclibankAsync(tcOpt, tnEntireClient, tcStartclientcode, tcEndclientcode, tcClientfilter, FileExt);
         }
-        public string getCanclibankAsync(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt, object userState) {
+        public string getCanclibankAsync(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -502,7 +502,7 @@ namespace FenraTo.AddonProxy {
         public void getcanaraexportAsync(string tcfilename) {
             base.Channel.getcanaraexportAsync(tcfilename);
         }
-        public string getcanaraexportAsync(string tcfilename, object userState) {
+        public string getcanaraexportAsync(string tcfilename, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -579,7 +579,7 @@ namespace FenraTo.AddonProxy {
         public void SendForgetPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom) {
             base.Channel.SendForgetPasswordAsync(cUserID, cUserName, cFirmNumber, cEmailID, cMobileNo, cSendingFrom);
         }
-        public string SendForgetPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom, object userState) {
+        public string SendForgetPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     string vVerificationCode;
@@ -622,7 +622,7 @@ namespace FenraTo.AddonProxy {
         public void SetUserPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cPassword, string cVerificationCode) {
             base.Channel.SetUserPasswordAsync(cUserID, cUserName, cFirmNumber, cPassword, cVerificationCode);
         }
-        public string SetUserPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cPassword, string cVerificationCode, object userState) {
+        public string SetUserPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cPassword, string cVerificationCode, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -662,7 +662,7 @@ namespace FenraTo.AddonProxy {
         public void getdealerrankAsync(Model.dealerranking vparam) {
             base.Channel.getdealerrankAsync(vparam);
         }
-        public string getdealerrankAsync(Model.dealerranking vparam, object userState) {
+        public string getdealerrankAsync(Model.dealerranking vparam, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     string lcFilename;
@@ -708,7 +708,7 @@ namespace FenraTo.AddonProxy {
         public void GetFormDefaultParamAsync(string cOptionName, int nReportCode) {
             base.Channel.GetFormDefaultParamAsync(cOptionName, nReportCode);
         }
-        public string GetFormDefaultParamAsync(string cOptionName, int nReportCode, object userState) {
+        public string GetFormDefaultParamAsync(string cOptionName, int nReportCode, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -748,7 +748,7 @@ namespace FenraTo.AddonProxy {
         public void SaveDefSettingAsync(Model.LayoutSC mParam) {
             base.Channel.SaveDefSettingAsync(mParam);
         }
-        public string SaveDefSettingAsync(Model.LayoutSC mParam, object userState) {
+        public string SaveDefSettingAsync(Model.LayoutSC mParam, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -787,7 +787,7 @@ namespace FenraTo.AddonProxy {
         public void SendOTPAsync(string cUserID, string cFirmNumber, Model.OtpMedium cOtpMedium) {
             base.Channel.SendOTPAsync(cUserID, cFirmNumber, cOtpMedium);
         }
-        public string SendOTPAsync(string cUserID, string cFirmNumber, Model.OtpMedium cOtpMedium, object userState) {
+        public string SendOTPAsync(string cUserID, string cFirmNumber, Model.OtpMedium cOtpMedium, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;
@@ -827,7 +827,7 @@ namespace FenraTo.AddonProxy {
         public void GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole) {
             base.Channel.GetRolesDetailsAsync(AddRole, EditRole, DeleteRole);
         }
-        public string GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole, object userState) {
+        public string GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole, object userState = null) {
             
                 System.Threading.ThreadPool.QueueUserWorkItem(delegate(object state) {
                     Exception _Exception = null;

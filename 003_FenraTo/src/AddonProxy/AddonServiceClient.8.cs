@@ -9,97 +9,7 @@ namespace FenraTo.AddonProxy
 
     public partial class AddonServiceClient : System.ServiceModel.ClientBase<AddonService>, AddonService
     {
-        public void SaveDataAsync(Model.ModFEPreferenceDetails mTempSetting, string UserAction, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void GetFrontendTempDataAsync(object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void getMasterDataAsync(object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void getKycDocAsync(string ClientCode, string FileType, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void getExchfilenameAsync(string tcExchange, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, int tnSettlement, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void getCanclibankAsync(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void getcanaraexportAsync(string tcfilename, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
         public void getSampleFilesAsync(string cFileType, string cInternalFileFormat, AppControls.BaseControl _BaseControl, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void SendForgetPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void SetUserPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cPassword, string cVerificationCode, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void getdealerrankAsync(Model.dealerranking vparam, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void GetFormDefaultParamAsync(string cOptionName, int nReportCode, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void SaveDefSettingAsync(Model.LayoutSC mParam, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void SendOTPAsync(string cUserID, string cFirmNumber, Model.OtpMedium cOtpMedium, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole, object userState = null) 
-        {
-            Task.Factory.StartNew(()=>
-            {
-            });
-        }
-        public void ManualpositionAsync(string tcDatacriteria, string tcFirmfilter, System.DateTime tdPoadate, string tcFirstexfile, string tcSecondexfile, string tcExportdatafor, int tnIgnoresales, int tnVarmargin, double tnCreditforsalehaircut, string tcVersioncontrol, int tnDeducttodayqty, int tnStocklogic, int tnCfshaircut, int tnIpaddress, int tnLoginFirm, int tnSoftwareprovider, int tnActiveclients, int tnNricfs, int tnNriclearstocks, int tnIgnorePoabenefitflag, int tnIgnoreprovider, int tnPersonalhaircut, int tnIncludemarginstock, int tnIgnoreSebimtfmarginstock, int tnClearstocksfornonpoa, int tnAboveage, string tcExchangecode, string tcBooktypecode, string tcExchangeoperation, int tnDealermaster, int tnDealerfrontcode, int tnIgnoreofferforbuy, int tnIgnoreSebimtf, object userState = null) 
         {
             Task.Factory.StartNew(()=>
             {
@@ -113,7 +23,7 @@ namespace FenraTo.AddonProxy
         /// Error, and userState comes back unchanged so the caller can match the reply to the
         /// request.
         /// </summary>
-        public void GetNewVersionNoAsync(string vApplicationName, string vVersionFolderName, string vCurrentVersionNo, string DevDllVer, object userState)
+        public void GetNewVersionNoAsync(string vApplicationName, string vVersionFolderName, string vCurrentVersionNo, string DevDllVer, object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             // Only DoWork is used. Completion is raised through the dispatcher below rather than
@@ -167,7 +77,7 @@ namespace FenraTo.AddonProxy
         /// Fire-and-report logout. There is no result value, so completion uses plain
         /// AsyncCompletedEventArgs, with only Error and userState meaningful.
         /// </summary>
-        public void LogoutAsync(string cOperator, object userState)
+        public void LogoutAsync(string cOperator, object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -208,7 +118,7 @@ namespace FenraTo.AddonProxy
         /// Connectivity probe. The caller tells success from failure through the returned string or
         /// the Error property of the completion args.
         /// </summary>
-        public void CheckConnAsync(object userState)
+        public void CheckConnAsync(object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -251,7 +161,7 @@ namespace FenraTo.AddonProxy
         /// Builds a zip from a list of documents described by FileName and reports the new zip's
         /// name.
         /// </summary>
-        public void DownloadPdfZipAsync(string FileName, object userState)
+        public void DownloadPdfZipAsync(string FileName, object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -309,7 +219,7 @@ namespace FenraTo.AddonProxy
         /// Single sign-on from a token. In both modes the completion carries the modUser returned,
         /// which is null if the call threw.
         /// </summary>
-        public void WELTEZASingleSignAsync(string Token, string WELTEZAFirmNo, string WELTEZAFayear, object userState)
+        public void WELTEZASingleSignAsync(string Token, string WELTEZAFirmNo, string WELTEZAFayear, object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -348,7 +258,7 @@ namespace FenraTo.AddonProxy
         /// Records a menu visit. The remote overload takes only the three arguments; the extra
         /// fixed values are supplied here only for the in-process business call.
         /// </summary>
-        public void OptionHistoryAsync(string MainMenu, string MenuName, int nAspUniqueid, object userState)
+        public void OptionHistoryAsync(string MainMenu, string MenuName, int nAspUniqueid, object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -389,7 +299,7 @@ namespace FenraTo.AddonProxy
         /// Records a menu state change. There is no result, so only Error and userState are
         /// meaningful on completion.
         /// </summary>
-        public void OptionHistoryBaseAsync(string vMenuName, string vState, object userState)
+        public void OptionHistoryBaseAsync(string vMenuName, string vState, object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -428,7 +338,7 @@ namespace FenraTo.AddonProxy
         /// Reads a zip at the given location into a Model.clsZipFile. In two-tier mode the location
         /// is resolved on this machine; otherwise the service resolves it on its side.
         /// </summary>
-        public void FiletoClszipAsync(string mZipFileLocation, object userState)
+        public void FiletoClszipAsync(string mZipFileLocation, object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -468,7 +378,7 @@ namespace FenraTo.AddonProxy
         /// parameters, and the lambda captures the parameters themselves, so the completion sees
         /// the values the call produced.
         /// </summary>
-        public void LD_PayrequestAsync(string tcFirmselection, string tcFinancialyear, string tcCodeSelection, string tcPaycategory, string tcProducts, string tcBranch, int tnBranch, string tcNBFC, int tnIntraday, int tnIncludeMargin, int tnIgnoreSubBroker, string p_Error, string p_Date, object userState)
+        public void LD_PayrequestAsync(string tcFirmselection, string tcFinancialyear, string tcCodeSelection, string tcPaycategory, string tcProducts, string tcBranch, int tnBranch, string tcNBFC, int tnIntraday, int tnIncludeMargin, int tnIgnoreSubBroker, string p_Error, string p_Date, object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -510,7 +420,7 @@ namespace FenraTo.AddonProxy
         /// Loads initial data for the payment request screen. The local method name differs from
         /// the service operation, so both must be kept in step if either is renamed.
         /// </summary>
-        public void LD_Payrequest_LoadedAsync(object userState)
+        public void LD_Payrequest_LoadedAsync(object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -549,7 +459,7 @@ namespace FenraTo.AddonProxy
         /// The same loading pattern for the MELVATOR payment request, with a local business method of a
         /// different name.
         /// </summary>
-        public void LD_MELVATOR_Payrequest_LoadedAsync(object userState)
+        public void LD_MELVATOR_Payrequest_LoadedAsync(object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -588,7 +498,7 @@ namespace FenraTo.AddonProxy
         /// Cheque number check against a cash/bank account and voucher. No value is returned, so
         /// the outcome reaches the caller only as success or as the exception in Error.
         /// </summary>
-        public void DuplicateChequeNoAsync(string CashBank, string ChequeNo, string VoucherNo, object userState)
+        public void DuplicateChequeNoAsync(string CashBank, string ChequeNo, string VoucherNo, object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -627,7 +537,7 @@ namespace FenraTo.AddonProxy
         /// Client cheque variant of the duplicate check. It reports the same way, through the Error
         /// property alone.
         /// </summary>
-        public void DuplClientChqNoAsync(string CashBank, string ChequeNo, string VoucherNo, object userState)
+        public void DuplClientChqNoAsync(string CashBank, string ChequeNo, string VoucherNo, object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
@@ -666,7 +576,7 @@ namespace FenraTo.AddonProxy
         /// Fetches firm details. Many out values are read, but only mResult is placed in the
         /// completion args; the rest stay local to this worker.
         /// </summary>
-        public void GetFirmDetailsAsync(object userState)
+        public void GetFirmDetailsAsync(object userState = null)
         {
             var vWorker = new System.ComponentModel.BackgroundWorker();
             vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)

@@ -9,7 +9,7 @@ namespace FenraTo.AddonProxy {
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class AddonServiceClient : System.ServiceModel.ClientBase<AddonService>, AddonService {
-        public void DownloadFileAsync(string FileName, object userState) {
+        public void DownloadFileAsync(string FileName, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -35,7 +35,7 @@ namespace FenraTo.AddonProxy {
             });
         }
 
-        public void GetCTCLTemplateMasterRecordsAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcCalledFor, object userState) {
+        public void GetCTCLTemplateMasterRecordsAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcCalledFor, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -116,7 +116,7 @@ namespace FenraTo.AddonProxy {
             });
         }
 
-        public void getCTCLTemplateMasterSaveAsync(string vMasterGrid, string vMasterData, string UserAction, object userState) {
+        public void getCTCLTemplateMasterSaveAsync(string vMasterGrid, string vMasterData, string UserAction, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string _result = null;
@@ -142,7 +142,7 @@ namespace FenraTo.AddonProxy {
             });
         }
 
-        public void LoadEquateDataAsync(string Segment,string Code,  string Symbol, string Series, string InstrumntName, string ExpiryDate, string OptionType, int StrikePriceFrom, int StrikePriceTo, bool DateChange, object userState) {
+        public void LoadEquateDataAsync(string Segment,string Code,  string Symbol, string Series, string InstrumntName, string ExpiryDate, string OptionType, int StrikePriceFrom, int StrikePriceTo, bool DateChange, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -168,7 +168,7 @@ namespace FenraTo.AddonProxy {
             });
         }
 
-        public void LoadExpiryDateAsync(string Segmnet, object userState) {
+        public void LoadExpiryDateAsync(string Segmnet, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -194,7 +194,7 @@ namespace FenraTo.AddonProxy {
             });
         }
 
-        public void fillBuySellAsync(object userState) {
+        public void fillBuySellAsync(object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -220,7 +220,7 @@ namespace FenraTo.AddonProxy {
             });
         }
 
-        public void UpdateInstruTempDetailsAsync(Model.InstruTempDetailsParams objInstruTempDetParams, object userState) {
+        public void UpdateInstruTempDetailsAsync(Model.InstruTempDetailsParams objInstruTempDetParams, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string _result = null;
@@ -246,7 +246,7 @@ namespace FenraTo.AddonProxy {
             });
         }
 
-        public void GetDataValidationAsync(int lnOrderPreference, string lcFirstExchange, string lcSecondExchange, string lcOffsetAc, object userState) {
+        public void GetDataValidationAsync(int lnOrderPreference, string lcFirstExchange, string lcSecondExchange, string lcOffsetAc, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -272,7 +272,7 @@ namespace FenraTo.AddonProxy {
             });
         }
 
-        public void GetGlobalOffsetMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, object userState) {
+        public void GetGlobalOffsetMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -300,7 +300,7 @@ namespace FenraTo.AddonProxy {
             });
         }
         
-        public void UpdateGlobalOffsetMasterAsync(Model.GlobalOffsetMasterParam vGlobalOffsetMaster, string useraction, object userState) {
+        public void UpdateGlobalOffsetMasterAsync(Model.GlobalOffsetMasterParam vGlobalOffsetMaster, string useraction, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string _result = null;
@@ -326,7 +326,7 @@ namespace FenraTo.AddonProxy {
             });
         }
         
-        public void getGlobalOffsetAccCriteriaAsync(string searchCriteria, object userState) {
+        public void getGlobalOffsetAccCriteriaAsync(string searchCriteria, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -352,7 +352,7 @@ namespace FenraTo.AddonProxy {
             });
         }
         
-        public void getOffSetAccDetailsAsync(string lcOffsetac,string lcSubString, object userState) {
+        public void getOffSetAccDetailsAsync(string lcOffsetac,string lcSubString, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -379,7 +379,7 @@ namespace FenraTo.AddonProxy {
         }
 
 
-        public void GetOffSetDrCrDetailsAsync(object userState) {
+        public void GetOffSetDrCrDetailsAsync(object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -405,7 +405,7 @@ namespace FenraTo.AddonProxy {
             });
         }
         
-        public void SendSMSAsync(int ReportCode, string FileName, object userState) {
+        public void SendSMSAsync(int ReportCode, string FileName, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string _result = null;
@@ -433,7 +433,7 @@ namespace FenraTo.AddonProxy {
             });
         }
         
-        public void getWritoffBalAsync(object userState) {
+        public void getWritoffBalAsync(object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -459,7 +459,7 @@ namespace FenraTo.AddonProxy {
             });
         }
 
-        public void ExProcWriteOffAsync(Model.WriteOffExProcParam vGetWriteOffExProcExeParm, string icfiledirectoryPath, int nchkFilegen, string FileName, object userState) {
+        public void ExProcWriteOffAsync(Model.WriteOffExProcParam vGetWriteOffExProcExeParm, string icfiledirectoryPath, int nchkFilegen, string FileName, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;
@@ -486,7 +486,7 @@ namespace FenraTo.AddonProxy {
             });
         }
 
-        public void getClientlisttableAsync(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend, object userState) {
+        public void getClientlisttableAsync(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend, object userState = null) {
             AddonServiceClient OBJ = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile _result = null;

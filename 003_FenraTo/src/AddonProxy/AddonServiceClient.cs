@@ -70,840 +70,595 @@ namespace FenraTo.AddonProxy
         {
             return base.Channel.GetNewVersionNo(out vVersionZipName, out vNoOfFilesInZip, vApplicationName, vVersionFolderName, DevDllVer, vCurrentVersionNo);
         }
-        
-        public event System.EventHandler<GetNewVersionNoCompletedEventArgs> GetNewVersionNoCompleted;
 
         public void Logout(string cOperator)
         {
             base.Channel.Logout(cOperator);
         }
-        
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> LogoutCompleted;
 
         public string CheckConn()
         {
             return base.Channel.CheckConn();
         }
         
-        public event System.EventHandler<CheckConnCompletedEventArgs> CheckConnCompleted;
-        
         public string DownloadPdfZip(string FileName)
         {
             return base.Channel.DownloadPdfZip(FileName);
         }
-        
-        public event System.EventHandler<DownloadPdfZipCompletedEventArgs> DownloadPdfZipCompleted;
         
         public Model.modUser WELTEZASingleSign(string Token, string WELTEZAFirmNo, string WELTEZAFayear)
         {
             return base.Channel.WELTEZASingleSign(Token, WELTEZAFirmNo, WELTEZAFayear);
         }
         
-        public event System.EventHandler<WELTEZASingleSignCompletedEventArgs> WELTEZASingleSignCompleted;
-        
         public void OptionHistory(string MainMenu, string MenuName, int nAspUniqueid)
         {
             base.Channel.OptionHistory(MainMenu, MenuName, nAspUniqueid);
         }
-        
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> OptionHistoryCompleted;
         
         public void OptionHistoryBase(string vMenuName, string vState)
         {
             base.Channel.OptionHistoryBase(vMenuName, vState);
         }
         
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> OptionHistoryBaseCompleted;
-        
         public Model.clsZipFile FiletoClszip(string mZipFileLocation)
         {
             return base.Channel.FiletoClszip(mZipFileLocation);
         }
-        
-        public event System.EventHandler<FiletoClszipCompletedEventArgs> FiletoClszipCompleted;
         
         public Model.clsZipFile LD_Payrequest(string tcFirmselection, string tcFinancialyear, string tcCodeSelection, string tcPaycategory, string tcProducts, string tcBranch, int tnBranch, string tcNBFC, int tnIntraday, int tnIncludeMargin, int tnIgnoreSubBroker, ref string p_Error, ref string p_Date)
         {
             return base.Channel.LD_Payrequest(tcFirmselection, tcFinancialyear, tcCodeSelection, tcPaycategory, tcProducts, tcBranch, tnBranch, tcNBFC, tnIntraday, tnIncludeMargin, tnIgnoreSubBroker, ref p_Error, ref p_Date);
         }
         
-        public event System.EventHandler<LD_PayrequestCompletedEventArgs> LD_PayrequestCompleted;
-        
         public Model.clsZipFile LD_Payrequest_Loaded()
         {
             return base.Channel.LD_Payrequest_Loaded();
         }
         
-        public event System.EventHandler<LD_Payrequest_LoadedCompletedEventArgs> LD_Payrequest_LoadedCompleted;
-        
         public Model.clsZipFile LD_MELVATOR_Payrequest_Loaded()
         {
             return base.Channel.LD_MELVATOR_Payrequest_Loaded();
         }
-        
-        public event System.EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs> LD_MELVATOR_Payrequest_LoadedCompleted;
 
         public void DuplicateChequeNo(string CashBank, string ChequeNo, string VoucherNo)
         {
             base.Channel.DuplicateChequeNo(CashBank, ChequeNo, VoucherNo);
         }
-        
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> DuplicateChequeNoCompleted;
 
         public void DuplClientChqNo(string CashBank, string ChequeNo, string VoucherNo)
         {
             base.Channel.DuplClientChqNo(CashBank, ChequeNo, VoucherNo);
         }
         
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> DuplClientChqNoCompleted;
-        
         public Model.clsZipFile GetFirmDetails(out string p_Error, out string p_DllVersion, out string ReportURI, out string ChatURI, out string tcBrokerName, out string RegAdd1, out string RegAdd2, out string RegAdd3, out string CorrAdd1, out string CorrAdd2, out string CorrAdd3, out bool DuplexEnable, out bool MultiLogin, out int NetTCPPort)
         {
             return base.Channel.GetFirmDetails(out p_Error, out p_DllVersion, out ReportURI, out ChatURI, out tcBrokerName, out RegAdd1, out RegAdd2, out RegAdd3, out CorrAdd1, out CorrAdd2, out CorrAdd3, out DuplexEnable, out MultiLogin, out NetTCPPort);
         }
-        
-        public event System.EventHandler<GetFirmDetailsCompletedEventArgs> GetFirmDetailsCompleted;
         
         public Model.clsZipFile DownloadFile(string FileName)
         {
             return base.Channel.DownloadFile(FileName);
         }
         
-        public event System.EventHandler<DownloadFileCompletedEventArgs> DownloadFileCompleted;
-        
         public Model.clsZipFile GetCTCLTemplateMasterRecords(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, string tcCalledFor)
         {
             return base.Channel.GetCTCLTemplateMasterRecords(out vCount, out RoleButton, vRecordnumber, AllRecords, tcCalledFor);
         }
-        
-        public event System.EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs> GetCTCLTemplateMasterRecordsCompleted;
         
         public Model.clsZipFile GetCTCLTemplateMasterGrid(out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> InstTempID, string InstTempCode)
         {
             return base.Channel.GetCTCLTemplateMasterGrid(out RoleButton, InstTempID, InstTempCode);
         }
         
-        public event System.EventHandler<GetCTCLTemplateMasterGridCompletedEventArgs> GetCTCLTemplateMasterGridCompleted;
-        
         public Model.clsZipFile getCTCLTemplateInstrumentDetail()
         {
             return base.Channel.getCTCLTemplateInstrumentDetail();
         }
-        
-        public event System.EventHandler<getCTCLTemplateInstrumentDetailCompletedEventArgs> getCTCLTemplateInstrumentDetailCompleted;
         
         public string getCTCLTemplateMasterSave(string vMasterGrid, string vMasterData, string UserAction)
         {
             return base.Channel.getCTCLTemplateMasterSave(vMasterGrid, vMasterData, UserAction);
         }
         
-        public event System.EventHandler<getCTCLTemplateMasterSaveCompletedEventArgs> getCTCLTemplateMasterSaveCompleted;
-        
         public Model.clsZipFile LoadEquateData(string Segment, string Code, string Symbol, string Series, string InstrumntName, string ExpiryDate, string OptionType, int StrikePriceFrom, int StrikePriceTo, bool DateChange)
         {
             return base.Channel.LoadEquateData(Segment, Code, Symbol, Series, InstrumntName, ExpiryDate, OptionType, StrikePriceFrom, StrikePriceTo, DateChange);
         }
-        
-        public event System.EventHandler<LoadEquateDataCompletedEventArgs> LoadEquateDataCompleted;
         
         public Model.clsZipFile LoadExpiryDate(string Segmnet)
         {
             return base.Channel.LoadExpiryDate(Segmnet);
         }
         
-        public event System.EventHandler<LoadExpiryDateCompletedEventArgs> LoadExpiryDateCompleted;
-        
         public Model.clsZipFile fillBuySell()
         {
             return base.Channel.fillBuySell();
         }
-        
-        public event System.EventHandler<fillBuySellCompletedEventArgs> fillBuySellCompleted;
         
         public string UpdateInstruTempDetails(Model.InstruTempDetailsParams objInstruTempDetParams)
         {
             return base.Channel.UpdateInstruTempDetails(objInstruTempDetParams);
         }
         
-        public event System.EventHandler<UpdateInstruTempDetailsCompletedEventArgs> UpdateInstruTempDetailsCompleted;
-        
         public Model.clsZipFile GetDataValidation(int lnOrderPreference, string lcFirstExchange, string lcSecondExchange, string lcOffsetAc)
         {
             return base.Channel.GetDataValidation(lnOrderPreference, lcFirstExchange, lcSecondExchange, lcOffsetAc);
         }
-        
-        public event System.EventHandler<GetDataValidationCompletedEventArgs> GetDataValidationCompleted;
         
         public Model.clsZipFile GetGlobalOffsetMaster(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords)
         {
             return base.Channel.GetGlobalOffsetMaster(out vCount, out RoleButton, vRecordnumber, AllRecords);
         }
         
-        public event System.EventHandler<GetGlobalOffsetMasterCompletedEventArgs> GetGlobalOffsetMasterCompleted;
-        
         public string UpdateGlobalOffsetMaster(Model.GlobalOffsetMasterParam vGlobalOffsetMaster, string useraction)
         {
             return base.Channel.UpdateGlobalOffsetMaster(vGlobalOffsetMaster, useraction);
         }
-        
-        public event System.EventHandler<UpdateGlobalOffsetMasterCompletedEventArgs> UpdateGlobalOffsetMasterCompleted;
         
         public Model.clsZipFile getGlobalOffsetAccCriteria(string searchCriteria)
         {
             return base.Channel.getGlobalOffsetAccCriteria(searchCriteria);
         }
         
-        public event System.EventHandler<getGlobalOffsetAccCriteriaCompletedEventArgs> getGlobalOffsetAccCriteriaCompleted;
-        
         public Model.clsZipFile getOffSetAccDetails(string lcOffsetac, string lcSubString)
         {
             return base.Channel.getOffSetAccDetails(lcOffsetac, lcSubString);
         }
         
-        public event System.EventHandler<getOffSetAccDetailsCompletedEventArgs> getOffSetAccDetailsCompleted;
-        
         public Model.clsZipFile GetOffSetDrCrDetails()
         {
             return base.Channel.GetOffSetDrCrDetails();
         }
-        
-        public event System.EventHandler<GetOffSetDrCrDetailsCompletedEventArgs> GetOffSetDrCrDetailsCompleted;
 
         public string SendSMS(out System.Collections.Generic.List<Model.SMSSEND> UpdateList, out string Errorlist, int ReportCode, string FileName)
         {
             return base.Channel.SendSMS(out UpdateList, out Errorlist, ReportCode, FileName);
         }
         
-        public event System.EventHandler<SendSMSCompletedEventArgs> SendSMSCompleted;
-        
         public Model.clsZipFile getWritoffBal()
         {
             return base.Channel.getWritoffBal();
         }
-        
-        public event System.EventHandler<getWritoffBalCompletedEventArgs> getWritoffBalCompleted;
         
         public Model.clsZipFile ExProcWriteOff(out Model.clsZipFile OutputDatFile, Model.WriteOffExProcParam vGetWriteOffExProcExeParm, string icfiledirectoryPath, int nchkFilegen, string FileName)
         {
             return base.Channel.ExProcWriteOff(out OutputDatFile, vGetWriteOffExProcExeParm, icfiledirectoryPath, nchkFilegen, FileName);
         }
         
-        public event System.EventHandler<ExProcWriteOffCompletedEventArgs> ExProcWriteOffCompleted;
-        
         public Model.clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend)
         {
             return base.Channel.getClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
         }
-        
-        public event System.EventHandler<getClientlisttableCompletedEventArgs> getClientlisttableCompleted;
         
         public Model.clsZipFile GetOffSetDetails(string OptionName)
         {
             return base.Channel.GetOffSetDetails(OptionName);
         }
         
-        public event System.EventHandler<GetOffSetDetailsCompletedEventArgs> GetOffSetDetailsCompleted;
-        
         public Model.clsZipFile ClientDatatable(string ctxtOffsetac, string SubString)
         {
             return base.Channel.ClientDatatable(ctxtOffsetac, SubString);
         }
         
-        public event System.EventHandler<ClientDatatableCompletedEventArgs> ClientDatatableCompleted;
-        
         public System.Collections.Generic.List<Model.OffDeCrExeParm> Offsetdrcrexepr(System.Collections.Generic.List<Model.OffDeCrExeParm> vGetOffDeCrExeParm)
         {
             return base.Channel.Offsetdrcrexepr(vGetOffDeCrExeParm);
         }
-        
-        public event System.EventHandler<OffsetdrcrexeprCompletedEventArgs> OffsetdrcrexeprCompleted;
 
         public void UserConfig(Model.Login.modUserConfig UserConfig1)
         {
             base.Channel.UserConfig(UserConfig1);
         }
         
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> UserConfigCompleted;
-        
         public byte[] getUserConfigDetails()
         {
             return base.Channel.getUserConfigDetails();
         }
-        
-        public event System.EventHandler<getUserConfigDetailsCompletedEventArgs> getUserConfigDetailsCompleted;
         
         public Model.clsZipFile GetCompanyMastertDetails()
         {
             return base.Channel.GetCompanyMastertDetails();
         }
         
-        public event System.EventHandler<GetCompanyMastertDetailsCompletedEventArgs> GetCompanyMastertDetailsCompleted;
-        
         public Model.clsZipFile GetReportSettings()
         {
             return base.Channel.GetReportSettings();
         }
-        
-        public event System.EventHandler<GetReportSettingsCompletedEventArgs> GetReportSettingsCompleted;
         
         public void UpdateSelectedTemplate(int ID, string lcAction)
         {
             base.Channel.UpdateSelectedTemplate(ID, lcAction);
         }
         
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> UpdateSelectedTemplateCompleted;
-        
         public Model.clsZipFile GetAllTemplates()
         {
             return base.Channel.GetAllTemplates();
         }
-        
-        public event System.EventHandler<GetAllTemplatesCompletedEventArgs> GetAllTemplatesCompleted;
         
         public Model.clsZipFile LD_GetNorkomMast(int tnEntireDate, int tnEntireModified, System.DateTime tdFromDate, System.DateTime tdToDate, int tnEntireBranch, string tcBrcode, int tnEntireRegion, string tcRegCode, ref string p_Error, out string tcXmlFileName)
         {
             return base.Channel.LD_GetNorkomMast(tnEntireDate, tnEntireModified, tdFromDate, tdToDate, tnEntireBranch, tcBrcode, tnEntireRegion, tcRegCode, ref p_Error, out tcXmlFileName);
         }
         
-        public event System.EventHandler<LD_GetNorkomMastCompletedEventArgs> LD_GetNorkomMastCompleted;
-        
         public Model.clsZipFile getNorkomMasterDetails(out System.Collections.Generic.List<string> RoleButton)
         {
             return base.Channel.getNorkomMasterDetails(out RoleButton);
         }
-        
-        public event System.EventHandler<getNorkomMasterDetailsCompletedEventArgs> getNorkomMasterDetailsCompleted;
         
         public Model.clsZipFile getMasterDetails(out System.Collections.Generic.List<string> RoleButton)
         {
             return base.Channel.getMasterDetails(out RoleButton);
         }
         
-        public event System.EventHandler<getMasterDetailsCompletedEventArgs> getMasterDetailsCompleted;
-        
         public string fnClientValidate(string p_str, string p_Error)
         {
             return base.Channel.fnClientValidate(p_str, p_Error);
         }
-        
-        public event System.EventHandler<fnClientValidateCompletedEventArgs> fnClientValidateCompleted;
         
         public Model.clsZipFile getClientDetails(int tnRowHandle, string tcClientCode, ref string p_Error)
         {
             return base.Channel.getClientDetails(tnRowHandle, tcClientCode, ref p_Error);
         }
         
-        public event System.EventHandler<getClientDetailsCompletedEventArgs> getClientDetailsCompleted;
-        
         public Model.clsZipFile getChequeDetails(string tcAcCode, string tcCheque, ref string p_Error)
         {
             return base.Channel.getChequeDetails(tcAcCode, tcCheque, ref p_Error);
         }
-        
-        public event System.EventHandler<getChequeDetailsCompletedEventArgs> getChequeDetailsCompleted;
         
         public Model.clsZipFile getClientFilter(int tnCorrelate, string tcSeriesBrCode, string tcSearchFilter, ref string p_Error)
         {
             return base.Channel.getClientFilter(tnCorrelate, tcSeriesBrCode, tcSearchFilter, ref p_Error);
         }
         
-        public event System.EventHandler<getClientFilterCompletedEventArgs> getClientFilterCompleted;
-        
         public string UpdateAutoCashBank(string p_ComionStr, string p_LoginDet, string p_Str, ref string p_msg)
         {
             return base.Channel.UpdateAutoCashBank(p_ComionStr, p_LoginDet, p_Str, ref p_msg);
         }
-        
-        public event System.EventHandler<UpdateAutoCashBankCompletedEventArgs> UpdateAutoCashBankCompleted;
         
         public Model.clsZipFile getDigitalContract(string Clientcode, System.DateTime StartDate, System.DateTime EndDate)
         {
             return base.Channel.getDigitalContract(Clientcode, StartDate, EndDate);
         }
         
-        public event System.EventHandler<getDigitalContractCompletedEventArgs> getDigitalContractCompleted;
-        
         public Model.clsZipFile getDigitalContractClient(System.DateTime StartDate, System.DateTime EndDate, string tcClientCode)
         {
             return base.Channel.getDigitalContractClient(StartDate, EndDate, tcClientCode);
         }
-        
-        public event System.EventHandler<getDigitalContractClientCompletedEventArgs> getDigitalContractClientCompleted;
         
         public Model.clsZipFile DigtalContract(System.Collections.Generic.List<Model.DigitalContract> _DigCont)
         {
             return base.Channel.DigtalContract(_DigCont);
         }
         
-        public event System.EventHandler<DigtalContractCompletedEventArgs> DigtalContractCompleted;
-        
         public Model.clsZipFile DigtalContractSave(System.Collections.Generic.List<Model.DigitalContract> _DigCont)
         {
             return base.Channel.DigtalContractSave(_DigCont);
         }
-        
-        public event System.EventHandler<DigtalContractSaveCompletedEventArgs> DigtalContractSaveCompleted;
         
         public string CommonRolesDetails(out System.Collections.Generic.List<string> RoleButton, string AddRole, string EditRole, string DeleteRole)
         {
             return base.Channel.CommonRolesDetails(out RoleButton, AddRole, EditRole, DeleteRole);
         }
         
-        public event System.EventHandler<CommonRolesDetailsCompletedEventArgs> CommonRolesDetailsCompleted;
-        
         public string SPBulkVouchDel(string tcStarVou, string tcEndVou, string Option)
         {
             return base.Channel.SPBulkVouchDel(tcStarVou, tcEndVou, Option);
         }
-        
-        public event System.EventHandler<SPBulkVouchDelCompletedEventArgs> SPBulkVouchDelCompleted;
         
         public Model.clsZipFile PaymentRequest_Britevan_ClientList(string tcMainstring)
         {
             return base.Channel.PaymentRequest_Britevan_ClientList(tcMainstring);
         }
         
-        public event System.EventHandler<PaymentRequest_Britevan_ClientListCompletedEventArgs> PaymentRequest_Britevan_ClientListCompleted;
-        
         public Model.clsZipFile PaymentRequest_Britevan(out System.Collections.Generic.List<double> tnLastReqAmtToken, string tcClientCode, int tnIntraday, int IncludeMarginAc)
         {
             return base.Channel.PaymentRequest_Britevan(out tnLastReqAmtToken, tcClientCode, tnIntraday, IncludeMarginAc);
         }
-        
-        public event System.EventHandler<PaymentRequest_BritevanCompletedEventArgs> PaymentRequest_BritevanCompleted;
         
         public System.Collections.Generic.List<Model.clsZipFile> ExecYearSpanreverse(out System.Collections.Generic.List<string> lstError, Model.OffDeCrExeParm vGetOffDeCrExeParm, System.Collections.Generic.List<Model.getSettlementMaster> _lstSettel)
         {
             return base.Channel.ExecYearSpanreverse(out lstError, vGetOffDeCrExeParm, _lstSettel);
         }
         
-        public event System.EventHandler<ExecYearSpanreverseCompletedEventArgs> ExecYearSpanreverseCompleted;
-        
         public Model.clsZipFile getChqRetDetails(Model.modChqRetDetailsparam param)
         {
             return base.Channel.getChqRetDetails(param);
         }
-        
-        public event System.EventHandler<getChqRetDetailsCompletedEventArgs> getChqRetDetailsCompleted;
         
         public Model.clsZipFile getStatusMemoDetails(out System.Collections.Generic.List<string> RoleButton)
         {
             return base.Channel.getStatusMemoDetails(out RoleButton);
         }
         
-        public event System.EventHandler<getStatusMemoDetailsCompletedEventArgs> getStatusMemoDetailsCompleted;
-        
         public string SaveChqRetDetails(System.Collections.Generic.List<Model.modChqRetDetails> list, Model.modChqRetDetailsparam param)
         {
             return base.Channel.SaveChqRetDetails(list, param);
         }
-        
-        public event System.EventHandler<SaveChqRetDetailsCompletedEventArgs> SaveChqRetDetailsCompleted;
         
         public System.Collections.Generic.List<string> getLastRowCbox()
         {
             return base.Channel.getLastRowCbox();
         }
         
-        public event System.EventHandler<getLastRowCboxCompletedEventArgs> getLastRowCboxCompleted;
-        
         public Model.clsZipFile getChqRetAuditDetails(Model.modChqRetDetailsparam param)
         {
             return base.Channel.getChqRetAuditDetails(param);
         }
-        
-        public event System.EventHandler<getChqRetAuditDetailsCompletedEventArgs> getChqRetAuditDetailsCompleted;
         
         public Model.clsZipFile getImportClientMaster(string tcFilename, int tnEmailstatus, string tcBendpcode, string tcBendpid, int tcTotalRec, int tcSucessRec, decimal tcRecPrec)
         {
             return base.Channel.getImportClientMaster(tcFilename, tnEmailstatus, tcBendpcode, tcBendpid, tcTotalRec, tcSucessRec, tcRecPrec);
         }
         
-        public event System.EventHandler<getImportClientMasterCompletedEventArgs> getImportClientMasterCompleted;
-        
         public Model.clsZipFile GetDpMaster(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype)
         {
             return base.Channel.GetDpMaster(out vCount, out RoleButton, vRecordnumber, AllRecords, tcOptiontype);
         }
-        
-        public event System.EventHandler<GetDpMasterCompletedEventArgs> GetDpMasterCompleted;
         
         public Model.clsZipFile getBasketBreakup(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, System.DateTime OptionName)
         {
             return base.Channel.getBasketBreakup(lstBasketBreakUp, OptionName);
         }
         
-        public event System.EventHandler<getBasketBreakupCompletedEventArgs> getBasketBreakupCompleted;
-        
         public Model.clsZipFile getExchangeDetailsWithBookType()
         {
             return base.Channel.getExchangeDetailsWithBookType();
         }
-        
-        public event System.EventHandler<getExchangeDetailsWithBookTypeCompletedEventArgs> getExchangeDetailsWithBookTypeCompleted;
         
         public Model.clsZipFile UnMarkBankRecon(System.Collections.Generic.List<Model.UnMarkBankReconData> lstUnMarkBankReco, string OptionName)
         {
             return base.Channel.UnMarkBankRecon(lstUnMarkBankReco, OptionName);
         }
         
-        public event System.EventHandler<UnMarkBankReconCompletedEventArgs> UnMarkBankReconCompleted;
-        
         public string getstockexhcangecode(string tcOperationtype)
         {
             return base.Channel.getstockexhcangecode(tcOperationtype);
         }
-        
-        public event System.EventHandler<getstockexhcangecodeCompletedEventArgs> getstockexhcangecodeCompleted;
         
         public string UpdateBankRecoVoucherDate(Model.BankRecoVoucherDateRequestSC objBankRecoVoucherDateRequestSC)
         {
             return base.Channel.UpdateBankRecoVoucherDate(objBankRecoVoucherDateRequestSC);
         }
         
-        public event System.EventHandler<UpdateBankRecoVoucherDateCompletedEventArgs> UpdateBankRecoVoucherDateCompleted;
-        
         public Model.clsZipFile getSettlementMaster(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate)
         {
             return base.Channel.getSettlementMaster(tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate);
         }
-        
-        public event System.EventHandler<getSettlementMasterCompletedEventArgs> getSettlementMasterCompleted;
         
         public Model.clsZipFile getSpanPenaltyMasters()
         {
             return base.Channel.getSpanPenaltyMasters();
         }
         
-        public event System.EventHandler<getSpanPenaltyMastersCompletedEventArgs> getSpanPenaltyMastersCompleted;
-        
         public Model.clsZipFile UpdateSpanPenalty(Model.SpanPenaltyJVRequestSC objSpanPenaltyJVRequest, System.DateTime dtTransDate, string strOptionName)
         {
             return base.Channel.UpdateSpanPenalty(objSpanPenaltyJVRequest, dtTransDate, strOptionName);
         }
-        
-        public event System.EventHandler<UpdateSpanPenaltyCompletedEventArgs> UpdateSpanPenaltyCompleted;
         
         public Model.clsZipFile getAccountDetails(Model.AccountDetailsReqParams objAccountDetailsReq, string AccountType)
         {
             return base.Channel.getAccountDetails(objAccountDetailsReq, AccountType);
         }
         
-        public event System.EventHandler<getAccountDetailsCompletedEventArgs> getAccountDetailsCompleted;
-        
         public Model.clsZipFile VerifyDetails(Model.Form10DBVerificationRequestSC objVerificationReq)
         {
             return base.Channel.VerifyDetails(objVerificationReq);
         }
-        
-        public event System.EventHandler<VerifyDetailsCompletedEventArgs> VerifyDetailsCompleted;
         
         public Model.clsZipFile GetFirmMaster(out Model.clsZipFile ScripExcep, string lcException)
         {
             return base.Channel.GetFirmMaster(out ScripExcep, lcException);
         }
         
-        public event System.EventHandler<GetFirmMasterCompletedEventArgs> GetFirmMasterCompleted;
-        
         public string LASClientAutoMarkup(string FirmNumber, string FinancialYear, string SecondFimrnumber)
         {
             return base.Channel.LASClientAutoMarkup(FirmNumber, FinancialYear, SecondFimrnumber);
         }
-        
-        public event System.EventHandler<LASClientAutoMarkupCompletedEventArgs> LASClientAutoMarkupCompleted;
         
         public Model.clsZipFile ShortageTradeFileSc(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstShortageTrade)
         {
             return base.Channel.ShortageTradeFileSc(lstShortageTrade);
         }
         
-        public event System.EventHandler<ShortageTradeFileScCompletedEventArgs> ShortageTradeFileScCompleted;
-        
         public Model.clsZipFile getArbitrialCloseOut(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstArbitrialCloseOut)
         {
             return base.Channel.getArbitrialCloseOut(lstArbitrialCloseOut);
         }
-        
-        public event System.EventHandler<getArbitrialCloseOutCompletedEventArgs> getArbitrialCloseOutCompleted;
         
         public Model.clsZipFile ExchangeMaster()
         {
             return base.Channel.ExchangeMaster();
         }
         
-        public event System.EventHandler<ExchangeMasterCompletedEventArgs> ExchangeMasterCompleted;
-        
         public string NilBrokerage(string NilBrokerage1)
         {
             return base.Channel.NilBrokerage(NilBrokerage1);
         }
-        
-        public event System.EventHandler<NilBrokerageCompletedEventArgs> NilBrokerageCompleted;
         
         public Model.clsZipFile JournalVoucherReinitilize(string VoucherType, string tnReInitilization)
         {
             return base.Channel.JournalVoucherReinitilize(VoucherType, tnReInitilization);
         }
         
-        public event System.EventHandler<JournalVoucherReinitilizeCompletedEventArgs> JournalVoucherReinitilizeCompleted;
-        
         public int GetTotalVoucher()
         {
             return base.Channel.GetTotalVoucher();
         }
-        
-        public event System.EventHandler<GetTotalVoucherCompletedEventArgs> GetTotalVoucherCompleted;
         
         public Model.clsZipFile GetHavalaCopySC(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp)
         {
             return base.Channel.GetHavalaCopySC(lstBasketBreakUp);
         }
         
-        public event System.EventHandler<GetHavalaCopySCCompletedEventArgs> GetHavalaCopySCCompleted;
-        
         public Model.clsZipFile GetCommodityDeliverySC(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp)
         {
             return base.Channel.GetCommodityDeliverySC(lstBasketBreakUp);
         }
-        
-        public event System.EventHandler<GetCommodityDeliverySCCompletedEventArgs> GetCommodityDeliverySCCompleted;
         
         public Model.clsZipFile ProductStockMovement(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstProductStockMovement)
         {
             return base.Channel.ProductStockMovement(lstProductStockMovement);
         }
         
-        public event System.EventHandler<ProductStockMovementCompletedEventArgs> ProductStockMovementCompleted;
-        
         public Model.clsZipFile EffectiveLedgerBalSC(out string tcFileName, out Model.clsZipFile vFileDetail, string ClientCode, int lnSegment, string Segment, System.DateTime TransDate, int lnExportclearbalance, int lnForthadddr, string tcOption, string tcMainstring, int tnEntirecompanies)
         {
             return base.Channel.EffectiveLedgerBalSC(out tcFileName, out vFileDetail, ClientCode, lnSegment, Segment, TransDate, lnExportclearbalance, lnForthadddr, tcOption, tcMainstring, tnEntirecompanies);
         }
-        
-        public event System.EventHandler<EffectiveLedgerBalSCCompletedEventArgs> EffectiveLedgerBalSCCompleted;
         
         public Model.clsZipFile BankResponseFileSC(out Model.clsZipFile loOutFile, System.Collections.Generic.List<Model.UnMarkBankReconData> lstBankResponse)
         {
             return base.Channel.BankResponseFileSC(out loOutFile, lstBankResponse);
         }
         
-        public event System.EventHandler<BankResponseFileSCCompletedEventArgs> BankResponseFileSCCompleted;
-        
         public Model.clsZipFile NoDmtDeliverySC(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstNoDmtDelivery, System.DateTime tdTransDate)
         {
             return base.Channel.NoDmtDeliverySC(lstNoDmtDelivery, tdTransDate);
         }
         
-        public event System.EventHandler<NoDmtDeliverySCCompletedEventArgs> NoDmtDeliverySCCompleted;
-        
         public Model.clsZipFile RefreshMisMarketRateSc(out System.Collections.Generic.List<string> RoleButton)
         {
             return base.Channel.RefreshMisMarketRateSc(out RoleButton);
         }
-        
-        public event System.EventHandler<RefreshMisMarketRateScCompletedEventArgs> RefreshMisMarketRateScCompleted;
 
         public void SaveMarketRate(Model.MarketRateSC SaveData)
         {
             base.Channel.SaveMarketRate(SaveData);
         }
         
-        public event System.EventHandler<SaveMarketRateCompletedEventArgs> SaveMarketRateCompleted;
-        
         public Model.clsZipFile GetCALTATRAContractSpecification(out System.Collections.Generic.List<string> RoleButton)
         {
             return base.Channel.GetCALTATRAContractSpecification(out RoleButton);
         }
-        
-        public event System.EventHandler<GetCALTATRAContractSpecificationCompletedEventArgs> GetCALTATRAContractSpecificationCompleted;
         
         public Model.clsZipFile GetSolvazaScrip()
         {
             return base.Channel.GetSolvazaScrip();
         }
         
-        public event System.EventHandler<GetSolvazaScripCompletedEventArgs> GetSolvazaScripCompleted;
-        
         public Model.clsZipFile AuditNotionalMFSc(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstAuditNotionalMFSc)
         {
             return base.Channel.AuditNotionalMFSc(lstAuditNotionalMFSc);
         }
-        
-        public event System.EventHandler<AuditNotionalMFScCompletedEventArgs> AuditNotionalMFScCompleted;
         
         public Model.clsZipFile GetBranchDetails(out int lnTotCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> RecordNo, bool AllRecords)
         {
             return base.Channel.GetBranchDetails(out lnTotCount, out RoleButton, RecordNo, AllRecords);
         }
         
-        public event System.EventHandler<GetBranchDetailsCompletedEventArgs> GetBranchDetailsCompleted;
-        
         public Model.clsZipFile SebiMtfOffsetdrcr(System.DateTime tdTransDate, string tcCodeSelection, string tcClientCode, string tcOption)
         {
             return base.Channel.SebiMtfOffsetdrcr(tdTransDate, tcCodeSelection, tcClientCode, tcOption);
         }
-        
-        public event System.EventHandler<SebiMtfOffsetdrcrCompletedEventArgs> SebiMtfOffsetdrcrCompleted;
         
         public Model.clsZipFile getHRTEntryDetails()
         {
             return base.Channel.getHRTEntryDetails();
         }
         
-        public event System.EventHandler<getHRTEntryDetailsCompletedEventArgs> getHRTEntryDetailsCompleted;
-        
         public string UpdateHRTEntryDetails(string p_str)
         {
             return base.Channel.UpdateHRTEntryDetails(p_str);
         }
-        
-        public event System.EventHandler<UpdateHRTEntryDetailsCompletedEventArgs> UpdateHRTEntryDetailsCompleted;
         
         public string InsertAutoDetails(string p_str, out string p_ExecutionStatus, out string p_OutputFileName)
         {
             return base.Channel.InsertAutoDetails(p_str, out p_ExecutionStatus, out p_OutputFileName);
         }
         
-        public event System.EventHandler<InsertAutoDetailsCompletedEventArgs> InsertAutoDetailsCompleted;
-        
-        public Model.clsZipFile GetHirerchyDetails()
-        {
-            return base.Channel.GetHirerchyDetails();
-        }
-        
-        public event System.EventHandler<GetHirerchyDetailsCompletedEventArgs> GetHirerchyDetailsCompleted;
-        
         public string AddHirerchyMaster(string tcStr)
         {
             return base.Channel.AddHirerchyMaster(tcStr);
         }
-        
-        public event System.EventHandler<AddHirerchyMasterCompletedEventArgs> AddHirerchyMasterCompleted;
         
         public Model.clsZipFile GetHierarchy_Data()
         {
             return base.Channel.GetHierarchy_Data();
         }
         
-        public event System.EventHandler<GetHierarchy_DataCompletedEventArgs> GetHierarchy_DataCompleted;
-        
         public Model.clsZipFile HierarchyExcelDet()
         {
             return base.Channel.HierarchyExcelDet();
         }
-        
-        public event System.EventHandler<HierarchyExcelDetCompletedEventArgs> HierarchyExcelDetCompleted;
         
         public Model.clsZipFile SaveData(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstEquityMargin)
         {
             return base.Channel.SaveData(lstEquityMargin);
         }
         
-        public event System.EventHandler<SaveDataCompletedEventArgs> SaveDataCompleted;
-        
         public Model.clsZipFile GetFrontendTempData(Model.InstruTempDetailsParams objInstruTempDetParams)
         {
             return base.Channel.GetFrontendTempData(objInstruTempDetParams);
         }
-        
-        public event System.EventHandler<GetFrontendTempDataCompletedEventArgs> GetFrontendTempDataCompleted;
         
         public Model.clsZipFile getMasterData(Model.MasterAddEditDelPram vMasterAddEditDelPram, Model.InstruTempDetailsParams objInstruTempDetParams, string tableName)
         {
             return base.Channel.getMasterData(vMasterAddEditDelPram, objInstruTempDetParams, tableName);
         }
         
-        public event System.EventHandler<getMasterDataCompletedEventArgs> getMasterDataCompleted;
-        
         public Model.clsZipFile getKycDoc(int KycID)
         {
             return base.Channel.getKycDoc(KycID);
         }
-        
-        public event System.EventHandler<getKycDocCompletedEventArgs> getKycDocCompleted;
         
         public Model.clsZipFile getExchfilename(System.DateTime Transdate, int Segment, int export, string Exchange, string Booktype, string user, out string SourceFile, out string Destfile, out System.Collections.Generic.List<Model.UploadseventDays> obl)
         {
             return base.Channel.getExchfilename(Transdate, Segment, export, Exchange, Booktype, user, out SourceFile, out Destfile, out obl);
         }
         
-        public event System.EventHandler<getExchfilenameCompletedEventArgs> getExchfilenameCompleted;
-        
         public Model.clsZipFile getCanclibank(int lnDataSessionID, int tnAngleSelection, System.DateTime tdTransDate, string tcClientCode, int tnsegment, string tcsegmentname, string tcMainstring, out string SourceFile, out string Destfile)
         {
             return base.Channel.getCanclibank(lnDataSessionID, tnAngleSelection, tdTransDate, tcClientCode, tnsegment, tcsegmentname, tcMainstring, out SourceFile, out Destfile);
         }
-        
-        public event System.EventHandler<getCanclibankCompletedEventArgs> getCanclibankCompleted;
         
         public Model.clsZipFile getcanaraexport(System.Collections.Generic.List<Model.UnMarkBankReconData> obj, out string Destfile, out string SourceFile)
         {
             return base.Channel.getcanaraexport(obj, out Destfile, out SourceFile);
         }
         
-        public event System.EventHandler<getcanaraexportCompletedEventArgs> getcanaraexportCompleted;
-        
         public Model.clsZipFile getSampleFiles()
         {
             return base.Channel.getSampleFiles();
         }
-        
-        public event System.EventHandler<getSampleFilesCompletedEventArgs> getSampleFilesCompleted;
         
         public string SendForgetPassword()
         {
             return base.Channel.SendForgetPassword();
         }
         
-        public event System.EventHandler<SendForgetPasswordCompletedEventArgs> SendForgetPasswordCompleted;
-        
         public int SetUserPassword(Model.ChangePassword ObjChangePass)
         {
             return base.Channel.SetUserPassword(ObjChangePass);
         }
-        
-        public event System.EventHandler<SetUserPasswordCompletedEventArgs> SetUserPasswordCompleted;
         
         public Model.clsZipFile getdealerrank(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstDealerRank)
         {
             return base.Channel.getdealerrank(lstDealerRank);
         }
         
-        public event System.EventHandler<getdealerrankCompletedEventArgs> getdealerrankCompleted;
-        
         public Model.clsZipFile GetFormDefaultParam()
         {
             return base.Channel.GetFormDefaultParam();
         }
-        
-        public event System.EventHandler<GetFormDefaultParamCompletedEventArgs> GetFormDefaultParamCompleted;
         
         public void SaveDefSetting(Model.clsZipFile DefSetting)
         {
             base.Channel.SaveDefSetting(DefSetting);
         }
         
-        public event System.EventHandler<SaveDefSettingCompletedEventArgs> SaveDefSettingCompleted;
-        
         public string SendOTP(string ClientCode)
         {
             return base.Channel.SendOTP(ClientCode);
         }
-        
-        public event System.EventHandler<SendOTPCompletedEventArgs> SendOTPCompleted;
         
         public Model.clsZipFile GetRolesDetails(string tcFormName, out string tcRolesText)
         {
             return base.Channel.GetRolesDetails(tcFormName, out tcRolesText);
         }
         
-        public event System.EventHandler<GetRolesDetailsCompletedEventArgs> GetRolesDetailsCompleted;
-        
         public Model.clsZipFile Manualposition(string SqlCommand)
         {
             return base.Channel.Manualposition(SqlCommand);
         }
-        
-        public event System.EventHandler<ManualpositionCompletedEventArgs> ManualpositionCompleted;
     }
 }

@@ -137,25 +137,5 @@ namespace FenraTo.DayToDayProxy {
             add { AddCompletedHandler(ref ablj, value); }
             remove { RemoveCompletedHandler(ref ablj, value); }
         }
-
-        private static void AddCompletedHandler<TArgs>(ref System.EventHandler<TArgs> handler, System.EventHandler<TArgs> value) {
-            System.EventHandler<TArgs> current = handler;
-            System.EventHandler<TArgs> previous;
-            do {
-                previous = current;
-                System.EventHandler<TArgs> combined = (System.EventHandler<TArgs>)System.Delegate.Combine(previous, value);
-                current = System.Threading.Interlocked.CompareExchange(ref handler, combined, previous);
-            } while ((object)current != (object)previous);
-        }
-
-        private static void RemoveCompletedHandler<TArgs>(ref System.EventHandler<TArgs> handler, System.EventHandler<TArgs> value) {
-            System.EventHandler<TArgs> current = handler;
-            System.EventHandler<TArgs> previous;
-            do {
-                previous = current;
-                System.EventHandler<TArgs> remaining = (System.EventHandler<TArgs>)System.Delegate.Remove(previous, value);
-                current = System.Threading.Interlocked.CompareExchange(ref handler, remaining, previous);
-            } while ((object)current != (object)previous);
-        }
     }
 }

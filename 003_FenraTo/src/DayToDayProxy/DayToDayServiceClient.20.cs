@@ -3,40 +3,6 @@ namespace FenraTo.DayToDayProxy {
     
     
     public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<DayToDayService>, FenraTo.DayToDayProxy.DayToDayService {
-        /// <summary>
-        /// Each method in this class starts the matching Invoke method on a pool thread and returns
-        /// at once. The Task from StartNew is dropped, so the caller cannot wait on it and cannot
-        /// see an exception it throws. userState is handed to the Invoke method unchanged.
-        /// </summary>
-        public void SaveAutobentransferAsync(string tcXmlFilename, System.DateTime tdTransactiondate, string ExchBooktypeFilter, int tnPledgetransfer, string tcPledgeedpcode, string tcPledgeedpid, string tcEntrydoneat, int tnPoaaccounttransfer, object userState = null) {
-            // The lambda captures the parameters themselves, so the call runs with whatever the
-            // arguments hold when the task actually starts.
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokeSaveAutobentransfer(tcXmlFilename, tdTransactiondate, ExchBooktypeFilter, tnPledgetransfer, tcPledgeedpcode, tcPledgeedpid, tcEntrydoneat, tnPoaaccounttransfer, userState));
-        }
-        
-        public void getSettlementCloseAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetSettlementClose(userState));
-        }
-        
-        /// <summary>
-        /// The SettlementClose instance is shared with the background task, not copied here.
-        /// Changing it after this call returns can change what gets sent.
-        /// </summary>
-        public void getSettlementDetailsAsync(Model.SettlementClose o, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetSettlementDetails(o, userState));
-        }
-        
-        public void getLastChqNoWithDRCRAsync(string AccountCode, string SeriesCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetLastChqNoWithDRCR(AccountCode, SeriesCode, userState));
-        }
-        
-        public void CashBankPayDetailsAsync(string vOpt, string Mode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokeCashBankPayDetails(vOpt, Mode, userState));
-        }
-        
-        public void CashBankPaySearchAsync(string vFilter, string vBranchCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokeCashBankPaySearch(vFilter, vBranchCode, userState));
-        }
         
         public void getCashBankEditAsync(string vVoucherNO, string Mode, string tcFinyear, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetCashBankEdit(vVoucherNO, Mode, tcFinyear, userState));
@@ -269,76 +235,6 @@ namespace FenraTo.DayToDayProxy {
         /// </summary>
         public void GetAutoDematTransModificationAsync(string tcDematsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcMethod, string tcTrantype, string tcDepository, string tcExcashsettlementfilter, string tchecklockstatus, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokeGetAutoDematTransModification(tcDematsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcMethod, tcTrantype, tcDepository, tcExcashsettlementfilter, tchecklockstatus, userState));
-        }
-        
-        public void setClientradesforModiAsync(string lcFileName, string lcDematOptionType, string lcDematTransactionType, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokesetClientradesforModi(lcFileName, lcDematOptionType, lcDematTransactionType, tdTransactionDate, tcClientCode, tcScripCode, userState));
-        }
-        
-        public void getDpCodeIDDepAsync(string tcClientCode, string tcDpCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetDpCodeIDDep(tcClientCode, tcDpCode, userState));
-        }
-        
-        public void getDirectClientAsync(string tcClientCode, string tcDircCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetDirectClient(tcClientCode, tcDircCode, userState));
-        }
-        
-        public void getParticularClientDetailsAsync(int vAngle, string vClientCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetParticularClientDetails(vAngle, vClientCode, userState));
-        }
-        
-        public void getPaymentRequestAsync(string tcClientcode, string tcPannumber, string tcFormStatus, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetPaymentRequest(tcClientcode, tcPannumber, tcFormStatus, userState));
-        }
-        
-        /// <summary>
-        /// _XmlDocument is a string, so the background task sees the value as it was at call time.
-        /// Only the reference is captured, and strings are immutable.
-        /// </summary>
-        public void SetPaymentRequest_SaveAsync(string _XmlDocument, string tcEntryDoneAt, string tcRequestedBy, string UserAction, string OptionCalled, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokeSetPaymentRequest_Save(_XmlDocument, tcEntryDoneAt, tcRequestedBy, UserAction, OptionCalled, userState));
-        }
-        
-        public void LDClientDebarredAsync(string tcClientcode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokeLDClientDebarred(tcClientcode, userState));
-        }
-        
-        /// <summary>
-        /// FrmDate and ToDate are DateTime values, which are structs. Each is copied into the
-        /// closure, so later changes by the caller do not affect this request.
-        /// </summary>
-        public void LDGridDataAsync(System.DateTime FrmDate, System.DateTime ToDate, string PendingStatus, string tcMainString, string ExcelName, int tnEntirerefno, string tcReferencenumber, string tcClientcode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokeLDGridData(FrmDate, ToDate, PendingStatus, tcMainString, ExcelName, tnEntirerefno, tcReferencenumber, tcClientcode, userState));
-        }
-        
-        public void LDUpdateQueryAsync(string tcClientCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokeLDUpdateQuery(tcClientCode, userState));
-        }
-        
-        /// <summary>
-        /// This takes no input besides userState. Any selection it acts on is not passed from here.
-        /// </summary>
-        public void LDSave_PaymentPenToInProcAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokeLDSave_PaymentPenToInProc(userState));
-        }
-        
-        public void LDImport_PaymentRequestAsync(string cFileName, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokeLDImport_PaymentRequest(cFileName, userState));
-        }
-        
-        public void getIntraDayPayoutAsync(string tcClientcode, string tcFormStatus, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetIntraDayPayout(tcClientcode, tcFormStatus, userState));
-        }
-        
-        public void getIntraDayVerificationAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetIntraDayVerification(userState));
-        }
-        
-        /// <summary>
-        /// The XML travels as a single immutable string, so it cannot change after the call.
-        /// </summary>
-        public void getIntraDaySaveAsync(string _XmlDocument, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvokegetIntraDaySave(_XmlDocument, userState));
         }
         
         public void GetCalloutDetailsAsync(object userState = null) {

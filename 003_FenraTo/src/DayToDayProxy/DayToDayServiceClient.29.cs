@@ -8,7 +8,7 @@ namespace FenraTo.DayToDayProxy
         /// exception. userState is passed through unchanged so a caller can match replies to
         /// requests.
         /// </summary>
-        public void getDirectClientAsync(string tcClientCode, string tcDircCode, object userState) {
+        public void getDirectClientAsync(string tcClientCode, string tcDircCode, object userState = null) {
             // StartNew queues the work on the thread pool, so the method returns at once and never
             // blocks the calling thread.
             System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -49,7 +49,7 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        public void getParticularClientDetailsAsync(int vAngle, string vClientCode, object userState) {
+        public void getParticularClientDetailsAsync(int vAngle, string vClientCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = default(System.Exception);
@@ -95,7 +95,7 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        public void getIntraDayPayoutAsync(string tcClientcode, string tcFormStatus, object userState) {
+        public void getIntraDayPayoutAsync(string tcClientcode, string tcFormStatus, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = default(System.Exception);
@@ -122,7 +122,7 @@ namespace FenraTo.DayToDayProxy
         /// This save returns a string result, so on failure the handler receives null as the
         /// result.
         /// </summary>
-        public void setClientradesforModiAsync(string lcFileName, string lcDematOptionType, string lcDematTransactionType, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode, object userState) {
+        public void setClientradesforModiAsync(string lcFileName, string lcDematOptionType, string lcDematTransactionType, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string mResult = default(string);
                 System.Exception _Exception = default(System.Exception);
@@ -177,7 +177,7 @@ namespace FenraTo.DayToDayProxy
         /// This update returns a string result. On failure the handler receives null together with
         /// the exception.
         /// </summary>
-        public void UpdateCustmrkupAsync(string tcFilename, string tcSaudaType, System.DateTime TdTrandate, object userState) {
+        public void UpdateCustmrkupAsync(string tcFilename, string tcSaudaType, System.DateTime TdTrandate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string mResult = default(string);
                 System.Exception _Exception = default(System.Exception);
@@ -204,7 +204,7 @@ namespace FenraTo.DayToDayProxy
         /// The list is handed as-is to either the local or the remote path. The result is an int,
         /// which stays 0 when the call throws.
         /// </summary>
-        public void GetContractCancelledAsync(System.Collections.Generic.List<Model.Institutionalsumm> mcontractCancelled, int tnZoomMenuUniqueID, object userState) {
+        public void GetContractCancelledAsync(System.Collections.Generic.List<Model.Institutionalsumm> mcontractCancelled, int tnZoomMenuUniqueID, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 // An int default of 0 cannot be told apart from a genuine zero result. Check Error
                 // before trusting this value.
@@ -256,7 +256,7 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        public void getDpCodeIDDepAsync(string tcClientCode, string tcDpCode, object userState) {
+        public void getDpCodeIDDepAsync(string tcClientCode, string tcDpCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = default(System.Exception);
@@ -283,7 +283,7 @@ namespace FenraTo.DayToDayProxy
         /// The local path calls UpdateChangePay, while the remote path calls
         /// LDImport_PaymentRequest. Both take only the file name.
         /// </summary>
-        public void LDImport_PaymentRequestAsync(string cFileName, object userState) {
+        public void LDImport_PaymentRequestAsync(string cFileName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = default(System.Exception);
@@ -306,7 +306,7 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        public void getPaymentRequestAsync(string tcClientcode, string tcPannumber, string tcFormStatus, object userState) {
+        public void getPaymentRequestAsync(string tcClientcode, string tcPannumber, string tcFormStatus, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = default(System.Exception);
@@ -333,7 +333,7 @@ namespace FenraTo.DayToDayProxy
         /// The XML payload and the four strings are forwarded in the same order to both paths. The
         /// string result is null on failure.
         /// </summary>
-        public void SetPaymentRequest_SaveAsync(string _XmlDocument , string tcEntryDoneAt, string tcRequestedBy, string UserAction, string OptionCalled, object userState) {
+        public void SetPaymentRequest_SaveAsync(string _XmlDocument , string tcEntryDoneAt, string tcRequestedBy, string UserAction, string OptionCalled, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string mResult = default(string);
                 System.Exception _Exception = default(System.Exception);
@@ -360,7 +360,7 @@ namespace FenraTo.DayToDayProxy
         /// This operation returns two values: a clsZipFile and a debarred reply flag. Both are
         /// passed on to the completed event.
         /// </summary>
-        public void LDClientDebarredAsync(string tcClientcode, object userState) {
+        public void LDClientDebarredAsync(string tcClientcode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 bool ReplyMessage = default(bool);
@@ -393,7 +393,7 @@ namespace FenraTo.DayToDayProxy
         /// <summary>
         /// All eight filter values are forwarded unchanged and in the same order to both paths.
         /// </summary>
-        public void LDGridDataAsync(System.DateTime FrmDate, System.DateTime ToDate, string PendingStatus, string tcMainString, string ExcelName, int tnEntirerefno, string tcReferencenumber, string tcClientcode, object userState) {
+        public void LDGridDataAsync(System.DateTime FrmDate, System.DateTime ToDate, string PendingStatus, string tcMainString, string ExcelName, int tnEntirerefno, string tcReferencenumber, string tcClientcode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = default(System.Exception);
@@ -416,7 +416,7 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        public void LDUpdateQueryAsync(string tcClientCode, object userState) {
+        public void LDUpdateQueryAsync(string tcClientCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = default(System.Exception);
@@ -442,7 +442,7 @@ namespace FenraTo.DayToDayProxy
         /// <summary>
         /// This takes no input and returns a string status, which is null on failure.
         /// </summary>
-        public void LDSave_PaymentPenToInProcAsync(object userState) {
+        public void LDSave_PaymentPenToInProcAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string mResult = default(string);
                 System.Exception _Exception = default(System.Exception);
@@ -492,7 +492,7 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        public void getIntraDayVerificationAsync(object userState) {
+        public void getIntraDayVerificationAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = default(System.Exception);
@@ -518,7 +518,7 @@ namespace FenraTo.DayToDayProxy
         /// <summary>
         /// This returns a string result and a batch number. Both are handed to the completed event.
         /// </summary>
-        public void getIntraDaySaveAsync(string _XmlDocument, object userState) {
+        public void getIntraDaySaveAsync(string _XmlDocument, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string mResult = default(string);
                 int tnBatchNo = default(int);
@@ -552,7 +552,7 @@ namespace FenraTo.DayToDayProxy
         /// This returns a clsZipFile and a directory path. Both are reported through
         /// getIntraDayFilePayOutCompleted.
         /// </summary>
-        public void getIntraDayFilePayOutAsync(string FileName, System.DateTime tdVoucherDate, string tcExchangeCode, object userState) {
+        public void getIntraDayFilePayOutAsync(string FileName, System.DateTime tdVoucherDate, string tcExchangeCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 string Directrypath = string.Empty;

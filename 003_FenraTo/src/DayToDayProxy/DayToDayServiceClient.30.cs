@@ -11,7 +11,7 @@ namespace FenraTo.DayToDayProxy {
         /// event's result array. userState is passed back unchanged so a caller can tell
         /// overlapping calls apart. Completions of several calls can arrive in any order.
         /// </summary>
-        public void GetfirmBehaviourAsync(object userState) {
+        public void GetfirmBehaviourAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 Model.clsZipFile mResult = null;
@@ -63,7 +63,7 @@ namespace FenraTo.DayToDayProxy {
         /// Same pattern as GetfirmBehaviourAsync for the batch number. In-process this maps to
         /// GetBatch, remotely to GetBatchno.
         /// </summary>
-        public void GetBatchnoAsync(object userState) {
+        public void GetBatchnoAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 Model.clsZipFile mResult = null;
@@ -102,7 +102,7 @@ namespace FenraTo.DayToDayProxy {
         /// nine arguments in the same order, so a new parameter has to be added to the BLL method
         /// and the service contract in the same position.
         /// </summary>
-        public void GetnetRateAsync(string tcExchangecode, string tcBooktypecode, string tcNewClientCode, string tcScripCode, string tcBuySell, double tnMarket, int tnQuantity, System.DateTime tdtrandate, int tnProduct, object userState) {
+        public void GetnetRateAsync(string tcExchangecode, string tcBooktypecode, string tcNewClientCode, string tcScripCode, string tcBuySell, double tnMarket, int tnQuantity, System.DateTime tdtrandate, int tnProduct, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 Model.clsZipFile mResult = null;
@@ -140,7 +140,7 @@ namespace FenraTo.DayToDayProxy {
         /// Client-list lookup. Completion is raised on the UI thread, with a null result if the
         /// call threw.
         /// </summary>
-        public void getClientlistAsync(object userState) {
+        public void getClientlistAsync(object userState = null) {
                 System.Threading.ThreadPool.QueueUserWorkItem(_ =>
                 {
                     Model.clsZipFile mResult = null;
@@ -178,7 +178,7 @@ namespace FenraTo.DayToDayProxy {
         /// unchanged in the same order to Checkinstclient in-process or to getcheckedclient
         /// remotely.
         /// </summary>
-        public void getcheckedclientAsync(string tcclientcode, string tcExch, string tcFamilyfilter, object userState) {
+        public void getcheckedclientAsync(string tcclientcode, string tcExch, string tcFamilyfilter, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 Model.clsZipFile mResult = null;
@@ -217,7 +217,7 @@ namespace FenraTo.DayToDayProxy {
         /// parameters carry flags (for example tnOnlyfailures, tnIgnorefamily), but this method
         /// passes them through untouched. Their meaning is decided by the callee.
         /// </summary>
-        public void GetInstitutionalsummaryAsync(string tcExchangecode, string tcBooktype, int tnSettlement, string tcClientfilter, System.DateTime tdTransactiondate, int tnPrintbouncecontract, int tnOnlyfailures, bool tlContbillcombile, string tcExchoperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, int tnstartcontractno, int tnendcontractno, int tnIgnoresubbrok, int tnIgnoreeconfirmation, int tnIgnorefamily, string tcSaudatype, string tcOptionname, int tnTurnoverautorein, int tnRunTurnbrokonrefresh, string tcBooktypecode, int tnManualoverride, object userState) {
+        public void GetInstitutionalsummaryAsync(string tcExchangecode, string tcBooktype, int tnSettlement, string tcClientfilter, System.DateTime tdTransactiondate, int tnPrintbouncecontract, int tnOnlyfailures, bool tlContbillcombile, string tcExchoperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, int tnstartcontractno, int tnendcontractno, int tnIgnoresubbrok, int tnIgnoreeconfirmation, int tnIgnorefamily, string tcSaudatype, string tcOptionname, int tnTurnoverautorein, int tnRunTurnbrokonrefresh, string tcBooktypecode, int tnManualoverride, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 Model.clsZipFile mResult = null;
@@ -258,7 +258,7 @@ namespace FenraTo.DayToDayProxy {
         /// Family lookup for an exchange group and trade date. It maps to getinstfamily in-process
         /// and getfamily remotely.
         /// </summary>
-        public void getfamilyAsync(string tcExchgroupvallan, System.DateTime tdTransactiondate, string tcFamily, string lcOption, string lcClientlistoption, object userState) {
+        public void getfamilyAsync(string tcExchgroupvallan, System.DateTime tdTransactiondate, string tcFamily, string lcOption, string lcClientlistoption, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 Model.clsZipFile mResult = null;
@@ -298,7 +298,7 @@ namespace FenraTo.DayToDayProxy {
         /// receives the caller's own mCashrestlist instance on the pool thread. The caller should
         /// leave that list unchanged until ExecuteInstupdateCompleted fires.
         /// </summary>
-        public void ExecuteInstupdateAsync(string tcfilename, string tcExchcode, string tcgroupcode, int tnvallan, System.DateTime tdSaudadate, string tcScripcode, string tcScripname, string tcBuysell, string tcSaudatype, string tcOperation, int tnProduct, int tnSubProduct, string tcOldClientid, int tnBlockdeal, int tnAllturnbrokY, System.Collections.Generic.List<Model.OrderTradeDet> mCashrestlist, bool tbCashsegment, int tnOldinstmrk, bool tbRunTurnoverBrokerage, bool tbTurnAutoreinitialize, string tcClearexchcode, string tcClearbooktypecode, string tcClearbooktype, int tnClearvallan, object userState) {
+        public void ExecuteInstupdateAsync(string tcfilename, string tcExchcode, string tcgroupcode, int tnvallan, System.DateTime tdSaudadate, string tcScripcode, string tcScripname, string tcBuysell, string tcSaudatype, string tcOperation, int tnProduct, int tnSubProduct, string tcOldClientid, int tnBlockdeal, int tnAllturnbrokY, System.Collections.Generic.List<Model.OrderTradeDet> mCashrestlist, bool tbCashsegment, int tnOldinstmrk, bool tbRunTurnoverBrokerage, bool tbTurnAutoreinitialize, string tcClearexchcode, string tcClearbooktypecode, string tcClearbooktype, int tnClearvallan, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 // A string result, unlike the lookup methods. It stays null when the update
@@ -341,7 +341,7 @@ namespace FenraTo.DayToDayProxy {
         /// pair with the following tcStart* values (family, client, scrip), and both are passed
         /// through as given.
         /// </summary>
-        public void ExecuteProcCashTurnbrokAsync(string tcExchcode, string tcBooktype, string tcBooktypecode, int tnVallan, System.DateTime tdTrandate, int tnOptionpremiumcheck, int tnIgnorecustodiantrad, int tnManualoverride, int tnOnlyInst, int tnOnlyFamily, string tcStartfamily, int tnOnlyClient, string tcStartClient, int tnOnlyScrip, string tcStartscrip, int tnInstitutionalmarket, string tcOptionType, object userState) {
+        public void ExecuteProcCashTurnbrokAsync(string tcExchcode, string tcBooktype, string tcBooktypecode, int tnVallan, System.DateTime tdTrandate, int tnOptionpremiumcheck, int tnIgnorecustodiantrad, int tnManualoverride, int tnOnlyInst, int tnOnlyFamily, string tcStartfamily, int tnOnlyClient, string tcStartClient, int tnOnlyScrip, string tcStartscrip, int tnInstitutionalmarket, string tcOptionType, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 string mResult = null;
@@ -379,7 +379,7 @@ namespace FenraTo.DayToDayProxy {
         /// Unmarks the given summary rows. In two-tier mode the BLL works on the caller's list
         /// instance from a pool thread, so the list should not be changed until completion.
         /// </summary>
-        public void ExecuteProcinstunmarkAsync(System.Collections.Generic.List<Model.Institutionalsumm> mTradeList, object userState) {
+        public void ExecuteProcinstunmarkAsync(System.Collections.Generic.List<Model.Institutionalsumm> mTradeList, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 string mResult = null;
@@ -417,7 +417,7 @@ namespace FenraTo.DayToDayProxy {
         /// Restores market state for one cash-segment client, scrip and side. The string result is
         /// null if the call failed.
         /// </summary>
-        public void ExecuteProcCashRestoremarketAsync(string tcExchcode, string tcBooktype, string tcBooktypecode, int tnVallan, string tcClientcode, string tcScripcode, string tcBuySell, int tninstitutionlot, int tninstitutionmarker, int tnBlockdeal, string tcOptionType, object userState) {
+        public void ExecuteProcCashRestoremarketAsync(string tcExchcode, string tcBooktype, string tcBooktypecode, int tnVallan, string tcClientcode, string tcScripcode, string tcBuySell, int tninstitutionlot, int tninstitutionmarker, int tnBlockdeal, string tcOptionType, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 string mResult = null;
@@ -456,7 +456,7 @@ namespace FenraTo.DayToDayProxy {
         /// price and option type instead of book type and vallan. Both tiers call a method named
         /// ExecuteProcFoRestoremarket.
         /// </summary>
-        public void ExecuteProcFoRestoremarketAsync(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcClientcode, string tcScripcode, string tcBuySell, int tninstitutionmarker, double tnStrikePrice, string tcOptiontype, object userState) {
+        public void ExecuteProcFoRestoremarketAsync(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcClientcode, string tcScripcode, string tcBuySell, int tninstitutionmarker, double tnStrikePrice, string tcOptiontype, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 string mResult = null;
@@ -495,7 +495,7 @@ namespace FenraTo.DayToDayProxy {
         /// tcBSE6a7afile, vFileDetail, and GetBSE6a7afileCompletedEventArgs reads them by those
         /// positions.
         /// </summary>
-        public void GetBSE6a7afileAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, string tcOddlotbooktypecode, int tnOddlotsettlement, string tcResponsefile, bool IsZoomCall, string[] tcZoomMenuDetails, string tcT1booktypecode, int tnT1Settlement, string tcOddlotT1booktypecode, int tnT1OddlotSettlement, object userState) {
+        public void GetBSE6a7afileAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, string tcOddlotbooktypecode, int tnOddlotsettlement, string tcResponsefile, bool IsZoomCall, string[] tcZoomMenuDetails, string tcT1booktypecode, int tnT1Settlement, string tcOddlotT1booktypecode, int tnT1OddlotSettlement, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 Model.clsZipFile mResult = null;
@@ -545,7 +545,7 @@ namespace FenraTo.DayToDayProxy {
         /// Order details together with their trades for one client and scrip, usable for both cash
         /// and F&amp;O via tbCashSegment. The result is one clsZipFile at index 0.
         /// </summary>
-        public void GetOrddetwithTradeAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstMark, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode, object userState) {
+        public void GetOrddetwithTradeAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstMark, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 Model.clsZipFile mResult = null;
@@ -583,7 +583,7 @@ namespace FenraTo.DayToDayProxy {
         /// Order-wise details that also return an XML file name through an out parameter. The array
         /// order is mResult then tcXMLFileName.
         /// </summary>
-        public void GetOrderwisedetailsAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstitutionallot, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode, object userState) {
+        public void GetOrderwisedetailsAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstitutionallot, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ =>
             {
                 Model.clsZipFile mResult = null;

@@ -16,7 +16,7 @@ namespace FenraTo.DayToDayProxy {
         /// outcome is reported only through SaveMannualRecoDetailsCompleted, raised on the UI
         /// dispatcher. All the other *Async methods in this class follow the same pattern.
         /// </summary>
-        public void SaveMannualRecoDetailsAsync(string tcBankrecoxmlfile, string vBankCode, System.DateTime vClearenceDate, object userState) {
+        public void SaveMannualRecoDetailsAsync(string tcBankrecoxmlfile, string vBankCode, System.DateTime vClearenceDate, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -72,7 +72,7 @@ namespace FenraTo.DayToDayProxy {
         /// reconciliation business object. The range is passed through without checking that start
         /// is not after end.
         /// </summary>
-        public void getMonthYearDetailsAsync(int tnStartYear, int tnEndYear, object userState) {
+        public void getMonthYearDetailsAsync(int tnStartYear, int tnEndYear, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -109,7 +109,7 @@ namespace FenraTo.DayToDayProxy {
         /// Loads client securities for one bank code. The business layer method is named
         /// getClientSec, while the remote operation is named getClientSecurity.
         /// </summary>
-        public void getClientSecurityAsync(string tcBankCode, object userState) {
+        public void getClientSecurityAsync(string tcBankCode, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -145,7 +145,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Takes no input beyond userState; fetches the inter-bank transfer lookup data.
         /// </summary>
-        public void GetIBTLookupAsync(object userState) {
+        public void GetIBTLookupAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -182,7 +182,7 @@ namespace FenraTo.DayToDayProxy {
         /// Sends the edited IBT lookup record for update. The record object is handed to the
         /// background thread as-is, so callers should not mutate it until UpdateIBTCompleted fires.
         /// </summary>
-        public void UpdateIBTAsync(Model.ScIBTLookup vIBT, object userState) {
+        public void UpdateIBTAsync(Model.ScIBTLookup vIBT, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -219,7 +219,7 @@ namespace FenraTo.DayToDayProxy {
         /// Fetches the custodial client list. The two angle integers are forwarded unchanged to
         /// both tiers.
         /// </summary>
-        public void getCustodialClientlisttableAsync(string tcCashstring, string tcFostring, int tnclientcodeAngle, int tnScripCodeAngle, object userState) {
+        public void getCustodialClientlisttableAsync(string tcCashstring, string tcFostring, int tnclientcodeAngle, int tnScripCodeAngle, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -257,7 +257,7 @@ namespace FenraTo.DayToDayProxy {
         /// Operation selects the action inside the business layer. The string result is returned to
         /// the caller untouched.
         /// </summary>
-        public void SetCustodialDVPBreakupAsync(string Exchcode, string Groupcode, int Vallan, string ClientCode, string ScripCode, string Operation, object userState) {
+        public void SetCustodialDVPBreakupAsync(string Exchcode, string Groupcode, int Vallan, string ClientCode, string ScripCode, string Operation, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -295,7 +295,7 @@ namespace FenraTo.DayToDayProxy {
         /// differently. The in-process call writes into RoleButtonArrey by ref, which is then
         /// copied into a new list. The remote call assigns RoleButton directly through out.
         /// </summary>
-        public void getNoDeliveryInformationAsync(string SettlementFilter, string OptionName, string FilterString, object userState) {
+        public void getNoDeliveryInformationAsync(string SettlementFilter, string OptionName, string FilterString, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -343,7 +343,7 @@ namespace FenraTo.DayToDayProxy {
         /// Produces an XML file name from the given file name, rate and filter criteria.
         /// RateOfAmount is passed as a string, and no parsing happens here.
         /// </summary>
-        public void GetXMLFileNameAsync(string FileName, string RateOfAmount, string FilterCriteria, object userState) {
+        public void GetXMLFileNameAsync(string FileName, string RateOfAmount, string FilterCriteria, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -381,7 +381,7 @@ namespace FenraTo.DayToDayProxy {
         /// are forwarded in the same order to both tiers, so the parameter order must match both
         /// signatures.
         /// </summary>
-        public void getClientlisttableAsync(string tcCashstring, string tcFostring, int tnclientcodeAngle, int tnScripCodeAngle, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, object userState) {
+        public void getClientlisttableAsync(string tcCashstring, string tcFostring, int tnclientcodeAngle, int tnScripCodeAngle, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -419,7 +419,7 @@ namespace FenraTo.DayToDayProxy {
         /// remote operation is ShortageAllocation. Role buttons come back exactly as in
         /// getNoDeliveryInformationAsync, with the same shared-field caveat.
         /// </summary>
-        public void ShortageAllocationAsync(string SettlementFilter, string Exchange, string BookType, int Settlement, int AllowReduction, string InternalCode, string tcProductfilter, System.DateTime tdMarketdate, object userState) {
+        public void ShortageAllocationAsync(string SettlementFilter, string Exchange, string BookType, int Settlement, int AllowReduction, string InternalCode, string tcProductfilter, System.DateTime tdMarketdate, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -459,7 +459,7 @@ namespace FenraTo.DayToDayProxy {
         /// Fetches the shortage XML file for a given internal code and payout date. The result is a
         /// clsZipFile rather than a path string.
         /// </summary>
-        public void GetShortageXMLFileAsync(string FileName, string FilePath, string FilterCriteria, string tcInternalcode, System.DateTime tdPayoutdate, object userState) {
+        public void GetShortageXMLFileAsync(string FileName, string FilePath, string FilterCriteria, string tcInternalcode, System.DateTime tdPayoutdate, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -495,7 +495,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Looks up details for one internal code.
         /// </summary>
-        public void GetInternalCodeAsync(string InternalCode, object userState) {
+        public void GetInternalCodeAsync(string InternalCode, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -532,7 +532,7 @@ namespace FenraTo.DayToDayProxy {
         /// Imports a bank receipt file by name. fileName is passed as given and is not checked for
         /// existence here.
         /// </summary>
-        public void YesBankAsync(string fileName, object userState) {
+        public void YesBankAsync(string fileName, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -570,7 +570,7 @@ namespace FenraTo.DayToDayProxy {
         /// array is filled but RoleButton is not rebuilt from it, unlike the other role-button
         /// calls. The value reported at line 509 is therefore whatever RoleButton already held.
         /// </summary>
-        public void getAccountNumberAsync(string ClientCode, string AccountNumber, string tcOptionType, object userState) {
+        public void getAccountNumberAsync(string ClientCode, string AccountNumber, string tcOptionType, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -609,7 +609,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Loads the client code list used by the receipt screen; takes no input.
         /// </summary>
-        public void GetClientCodeAsync(object userState) {
+        public void GetClientCodeAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -645,7 +645,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Loads the narration code list; takes no input.
         /// </summary>
-        public void GetNarrationCodeAsync(object userState) {
+        public void GetNarrationCodeAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -683,7 +683,7 @@ namespace FenraTo.DayToDayProxy {
         /// and a file detail object. tcVoucherfile starts as the empty string and vFileDetail as
         /// null, so a failed call reports those starting values.
         /// </summary>
-        public void YesBankAddAsync(string fileName, string tcYesbankXmlfile, System.DateTime tdVoucherdate, string tcSeriescode, string tcSeriestag, string Narration1, string Narration2, string Narration3, string Narration4, string tcCashbankcode, string tcExchangecode, string tcFilepath, string tcYesbankcode, System.DateTime tdShortDate, string OptionName, int tnPurpose, object userState) {
+        public void YesBankAddAsync(string fileName, string tcYesbankXmlfile, System.DateTime tdVoucherdate, string tcSeriescode, string tcSeriestag, string Narration1, string Narration2, string Narration3, string Narration4, string tcCashbankcode, string tcExchangecode, string tcFilepath, string tcYesbankcode, System.DateTime tdShortDate, string OptionName, int tnPurpose, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;
@@ -727,7 +727,7 @@ namespace FenraTo.DayToDayProxy {
         /// Same as YesBankAddAsync, except the voucher date is taken as a string rather than a
         /// DateTime and is forwarded unparsed.
         /// </summary>
-        public void AtomYesBankAddAsync(string fileName, string tcYesbankXmlfile, string tdVoucherdate, string tcSeriescode, string tcSeriestag, string Narration1, string Narration2, string Narration3, string Narration4, string tcCashbankcode, string tcExchangecode, string tcFilepath, string tcYesbankcode, System.DateTime tdShortDate, string OptionName, int tnPurpose, object userState) {
+        public void AtomYesBankAddAsync(string fileName, string tcYesbankXmlfile, string tdVoucherdate, string tcSeriescode, string tcSeriestag, string Narration1, string Narration2, string Narration3, string Narration4, string tcCashbankcode, string tcExchangecode, string tcFilepath, string tcYesbankcode, System.DateTime tdShortDate, string OptionName, int tnPurpose, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
                 DayToDayServiceClient dayToDayService;

@@ -10,7 +10,7 @@ namespace FenraTo.DayToDayProxy {
         /// the only way to tell the completions apart. The thread is created with default settings,
         /// so it is a foreground thread and keeps the process alive until the call returns.
         /// </summary>
-        public void GetYesBankImageAsync(string ImageName, object userState) {
+        public void GetYesBankImageAsync(string ImageName, object userState = null) {
             // The lambda captures the method parameters and the locals declared inside it. Each
             // call therefore works on its own copies of the value arguments, while reference
             // arguments such as lists are shared with the caller.
@@ -55,7 +55,7 @@ namespace FenraTo.DayToDayProxy {
             return;
         }
         
-        public void AtomBankAddAsync(string tcAtombankXmlfile, string BranchCode, int tnThirdpartycollection, string tcThirdPartyaccount, object userState) {
+        public void AtomBankAddAsync(string tcAtombankXmlfile, string BranchCode, int tnThirdpartycollection, string tcThirdPartyaccount, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -86,7 +86,7 @@ namespace FenraTo.DayToDayProxy {
         /// Despite the parameter name, this only forwards the file argument to PaymentImportData.
         /// Results and errors are reported the same way as in GetYesBankImageAsync.
         /// </summary>
-        public void PaymentImportDataAsync(string tcAtombankXmlfile, object userState) {
+        public void PaymentImportDataAsync(string tcAtombankXmlfile, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -117,7 +117,7 @@ namespace FenraTo.DayToDayProxy {
         /// The two dates and the three option values are passed through unchanged to
         /// PaymentCheckerMaker, in the same order on both paths.
         /// </summary>
-        public void PaymentCheckerMakerAsync(System.DateTime tdEffectiveDate, System.DateTime tdLastDate, int IncludeFO, int ThisrPartyCheque, string OptioName, object userState) {
+        public void PaymentCheckerMakerAsync(System.DateTime tdEffectiveDate, System.DateTime tdLastDate, int IncludeFO, int ThisrPartyCheque, string OptioName, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -149,7 +149,7 @@ namespace FenraTo.DayToDayProxy {
         /// PaymentMakerCheckerSave on the business layer. Keep both names in step when renaming
         /// either one.
         /// </summary>
-        public void PaymentCheckerMakerSaveAsync(string FileName, string OptionName, object userState) {
+        public void PaymentCheckerMakerSaveAsync(string FileName, string OptionName, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -183,7 +183,7 @@ namespace FenraTo.DayToDayProxy {
         /// until PaymentCheckerMakerDeleteCompleted fires. If the list is null, the exception is
         /// raised inside the try block and reported through Error.
         /// </summary>
-        public void PaymentCheckerMakerDeleteAsync(System.Collections.Generic.List<string> VouchrNumber, object userState) {
+        public void PaymentCheckerMakerDeleteAsync(System.Collections.Generic.List<string> VouchrNumber, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -216,7 +216,7 @@ namespace FenraTo.DayToDayProxy {
         /// p_Error is handed by ref to the callee on both paths. The callee may change it, but only
         /// mResult is placed in the event arguments.
         /// </summary>
-        public void getAccruedrealizedAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartvallan, int tnEndvallan, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcDatacriteria, string tcExchangeoperation, int tnDifference, string p_Error, object userState) {
+        public void getAccruedrealizedAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartvallan, int tnEndvallan, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcDatacriteria, string tcExchangeoperation, int tnDifference, string p_Error, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -247,7 +247,7 @@ namespace FenraTo.DayToDayProxy {
         /// mList is shared with the caller and read on the worker thread, so it must stay unchanged
         /// until UpdateOmgeoBlCompleted fires.
         /// </summary>
-        public void UpdateOmgeoBlAsync(System.Collections.Generic.List<Model.Institutionalsumm> mList, System.DateTime tdTransactionDate, int tnMenuUniqueID, object userState) {
+        public void UpdateOmgeoBlAsync(System.Collections.Generic.List<Model.Institutionalsumm> mList, System.DateTime tdTransactionDate, int tnMenuUniqueID, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -276,7 +276,7 @@ namespace FenraTo.DayToDayProxy {
             return;
         }
         
-        public void GetsearchClientAsync(string tcFirmnumber, string tcFiltercond, string tcBranchFilter, string tcSubstring, object userState) {
+        public void GetsearchClientAsync(string tcFirmnumber, string tcFiltercond, string tcBranchFilter, string tcSubstring, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -305,7 +305,7 @@ namespace FenraTo.DayToDayProxy {
             return;
         }
         
-        public void GetmasterAsync(string tcMainstring, string tcstring, object userState) {
+        public void GetmasterAsync(string tcMainstring, string tcstring, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -339,7 +339,7 @@ namespace FenraTo.DayToDayProxy {
         /// GetDivallocationDetCompleted fires. The service operation is named GetDivallocationDet,
         /// while the business layer method is GetDivAllocation.
         /// </summary>
-        public void GetDivallocationDetAsync(System.Collections.Generic.List<Model.BeneficiaryDivAllocationSC> mList, string tcScripcode, System.DateTime tdTransactiondt, double tnRatepershare, int tnDebitqtyforDiv, bool tlAllocatebyqty, string tcScripxmlfile, object userState) {
+        public void GetDivallocationDetAsync(System.Collections.Generic.List<Model.BeneficiaryDivAllocationSC> mList, string tcScripcode, System.DateTime tdTransactiondt, double tnRatepershare, int tnDebitqtyforDiv, bool tlAllocatebyqty, string tcScripxmlfile, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -372,7 +372,7 @@ namespace FenraTo.DayToDayProxy {
         /// service call together, or values will land in the wrong position without any compile
         /// error wherever neighbouring types match.
         /// </summary>
-        public void ExportJVfordivallocationAsync(string tcXmlfilename, string tcScripcode, string tcScripname, string tcJvnumber, int tnUseseries, string tcDebitaccode, string tcExchCode, string tcNarraion1, string tcNarraion2, string tcNarraion3, string tcNarraion4, string tcSeriscode, string tcSeriestag, System.DateTime tdUpdatedt, System.DateTime tdJvDate, int tnMarkDebitqty, double tnRatepershare, bool tbBeneficiarydiv, bool lbScripimport, string tcTdsaccount, double tnTdsrate, object userState) {
+        public void ExportJVfordivallocationAsync(string tcXmlfilename, string tcScripcode, string tcScripname, string tcJvnumber, int tnUseseries, string tcDebitaccode, string tcExchCode, string tcNarraion1, string tcNarraion2, string tcNarraion3, string tcNarraion4, string tcSeriscode, string tcSeriestag, System.DateTime tdUpdatedt, System.DateTime tdJvDate, int tnMarkDebitqty, double tnRatepershare, bool tbBeneficiarydiv, bool lbScripimport, string tcTdsaccount, double tnTdsrate, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -401,7 +401,7 @@ namespace FenraTo.DayToDayProxy {
             return;
         }
         
-        public void GetLastseriesnoAsync(string tcSeriescode, object userState) {
+        public void GetLastseriesnoAsync(string tcSeriescode, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -499,7 +499,7 @@ namespace FenraTo.DayToDayProxy {
         /// The arguments go to getcompaylist on bllPOAPayin or on the service, unchanged and in the
         /// same order.
         /// </summary>
-        public void getcompaylistAsync(int tnAngleselection, System.DateTime tdTransaction, string tcMainstring, string tcSubstring, object userState) {
+        public void getcompaylistAsync(int tnAngleselection, System.DateTime tdTransaction, string tcMainstring, string tcSubstring, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -530,7 +530,7 @@ namespace FenraTo.DayToDayProxy {
         /// This is the only operation here that returns two values. The main result goes in
         /// Results[0] and the file detail in Results[1].
         /// </summary>
-        public void GetJvForReversalFinanceAsync(string tcStartJvnumber, string tcEndJvnumber, System.DateTime tdTransactiondate, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, object userState) {
+        public void GetJvForReversalFinanceAsync(string tcStartJvnumber, string tcEndJvnumber, System.DateTime tdTransactiondate, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;
@@ -568,7 +568,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// tcOption is passed through unchanged to POAPayinDetails on both paths.
         /// </summary>
-        public void POAPayinDetailsAsync(System.DateTime TranDate, string tcOption, object userState) {
+        public void POAPayinDetailsAsync(System.DateTime TranDate, string tcOption, object userState = null) {
             System.Threading.Thread pth = new System.Threading.Thread(() =>
             {
                 Exception _Exception = null;

@@ -4,7 +4,7 @@ namespace FenraTo.DayToDayProxy {
     public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<DayToDayService>, DayToDayService {
         
         /// <remarks/>
-        public void poatomarketinstructionAsync(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, System.DateTime tdPoadate, string tcDpid, int tnProductpickup, string tcDepository, string tcTransfercritieria, string tcBackend, System.DateTime tdExecutiondate, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorenbfcfirm, string tcNbfcFirmnumber, int tnOnlylasclient, int tnSpicepoa, int tnCheckholding, int multiDP, string tcResponseFile, int tnPoainNbfc, string tcSecuritiesFirmnumber, string OptionName, int tnOfferforbuy, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, string tcOperation, int tnIgnoreSpanclient, System.DateTime tdTransactiondate, string tcScripfilter, string tcPoadpid, string tcPoadpcode, int tnOnlyFinance, System.DateTime tdFinancedate, int tnUseallPoaid, string tcEarlyPayinsettlement, int tnNonpoastocks, int tnUsedeemedpayin, int tnUseonlyunpledge, int tnChecksegment, int tnMarketHoursPayin, int tnOtprejectedrecords, System.DateTime tdOtpdate, object userState) {
+        public void poatomarketinstructionAsync(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, System.DateTime tdPoadate, string tcDpid, int tnProductpickup, string tcDepository, string tcTransfercritieria, string tcBackend, System.DateTime tdExecutiondate, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorenbfcfirm, string tcNbfcFirmnumber, int tnOnlylasclient, int tnSpicepoa, int tnCheckholding, int multiDP, string tcResponseFile, int tnPoainNbfc, string tcSecuritiesFirmnumber, string OptionName, int tnOfferforbuy, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, string tcOperation, int tnIgnoreSpanclient, System.DateTime tdTransactiondate, string tcScripfilter, string tcPoadpid, string tcPoadpcode, int tnOnlyFinance, System.DateTime tdFinancedate, int tnUseallPoaid, string tcEarlyPayinsettlement, int tnNonpoastocks, int tnUsedeemedpayin, int tnUseonlyunpledge, int tnChecksegment, int tnMarketHoursPayin, int tnOtprejectedrecords, System.DateTime tdOtpdate, object userState = null) {
             // The work runs on a thread-pool task so the UI thread stays free. Every exception is
             // caught inside the task and handed to the completed event, so none is left unobserved
             // on the task itself.
@@ -49,7 +49,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public void poaExportAsync(int tnDatasessionid, string tcCertificateSubject, string tcDpid, long tnChequeno, int tnLasclients, string tcBackend, int tnHoldingbalance, string tcPoaFile, System.DateTime tdExecutiondate, int tnSpicePoa, string tcFilepath, int tnMultidp, int tnDirectexport, int tnNsdledpm, int tnSettlementPocket, string tcTransferto, string tcDepository, int tnPrefixformat, int tnReasoncode, string tcReasondesc, int tnPhysicaltransfer, string tcPoadpid, string tcPoadpcode, string tcPrefix, int tnBatchnumber, int tnOfferforbuy, int tnDireExpLDDp, System.DateTime tdPoadate, string tcOption, int tnEasiformat, int tnNonpoastocks, int tnTransnetformat, int tnEdisnsdlearlypayin, int tnDirectAPI, int tnMarketHoursPayin, string tcExchangeOperation, string tcDdpiPoaid, string tcDdpiPoacode, int tnUccCompulsory, object userState) {
+        public void poaExportAsync(int tnDatasessionid, string tcCertificateSubject, string tcDpid, long tnChequeno, int tnLasclients, string tcBackend, int tnHoldingbalance, string tcPoaFile, System.DateTime tdExecutiondate, int tnSpicePoa, string tcFilepath, int tnMultidp, int tnDirectexport, int tnNsdledpm, int tnSettlementPocket, string tcTransferto, string tcDepository, int tnPrefixformat, int tnReasoncode, string tcReasondesc, int tnPhysicaltransfer, string tcPoadpid, string tcPoadpcode, string tcPrefix, int tnBatchnumber, int tnOfferforbuy, int tnDireExpLDDp, System.DateTime tdPoadate, string tcOption, int tnEasiformat, int tnNonpoastocks, int tnTransnetformat, int tnEdisnsdlearlypayin, int tnDirectAPI, int tnMarketHoursPayin, string tcExchangeOperation, string tcDdpiPoaid, string tcDdpiPoacode, int tnUccCompulsory, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 // The warning text and the second zip file come back through out parameters. They
@@ -85,7 +85,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public void setPoastkupdateAsync(string tcPoaxmlfile, System.DateTime tdPoadate, object userState) {
+        public void setPoastkupdateAsync(string tcPoaxmlfile, System.DateTime tdPoadate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -111,7 +111,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public void getMasterDtlsAsync(object userState) {
+        public void getMasterDtlsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -137,7 +137,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public void CompanyForExchange_BooktypeAsync(string tcExchangecode, string tcBooktypecode, int tnFullstkcode, string tcDbfalias, int tnIndexorder, int tnDatasessionid, string tcMainstring, int tnAngleselection, object userState) {
+        public void CompanyForExchange_BooktypeAsync(string tcExchangecode, string tcBooktypecode, int tnFullstkcode, string tcDbfalias, int tnIndexorder, int tnDatasessionid, string tcMainstring, int tnAngleselection, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -163,7 +163,7 @@ namespace FenraTo.DayToDayProxy {
         }
         
         /// <remarks/>
-        public void ClientNetRateDtlsAsync(string tcExchcode, string tcExchangeoperation, string tcBooktypecode, int tnProductcode, string tcClientcode, string tcInternalclientcode, string tcScripcode, System.DateTime tdTransactiondate, string tcBuyselltype, double tnMarketrate, double tnStrikeprice, string tcInstrumenttype, double tnQuantity, object userState) {
+        public void ClientNetRateDtlsAsync(string tcExchcode, string tcExchangeoperation, string tcBooktypecode, int tnProductcode, string tcClientcode, string tcInternalclientcode, string tcScripcode, System.DateTime tdTransactiondate, string tcBuyselltype, double tnMarketrate, double tnStrikeprice, string tcInstrumenttype, double tnQuantity, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -192,7 +192,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public void SaveManualTransEntryAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcManualEntryFile, string tcOperation, System.DateTime tdTransactiondate, string tcFilepath, string tcBooktype, int tnConvertqtystring, string tcMembercode, bool tlClienttoclient, object userState) {
+        public void SaveManualTransEntryAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcManualEntryFile, string tcOperation, System.DateTime tdTransactiondate, string tcFilepath, string tcBooktype, int tnConvertqtystring, string tcMembercode, bool tlClienttoclient, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -218,7 +218,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public void getMTCClientListAsync(string tcMainstring, string tcOption, object userState) {
+        public void getMTCClientListAsync(string tcMainstring, string tcOption, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -244,7 +244,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public void getCheckLockStatusAsync(string tcFieldname, string tcExchange, string tcBooktypecode, int tnVallan, string tcDbfalias, System.DateTime tdFinancedate, bool tlFinance, object userState) {
+        public void getCheckLockStatusAsync(string tcFieldname, string tcExchange, string tcBooktypecode, int tnVallan, string tcDbfalias, System.DateTime tdFinancedate, bool tlFinance, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 // The lock status is an int that defaults to 0. A failed call therefore also
@@ -272,7 +272,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public void AutoPayVoucherDetailsAsync(object userState) {
+        public void AutoPayVoucherDetailsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -304,7 +304,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public void payautoAsync(System.DateTime tdVoucherdate, System.DateTime tdEffectivedate, System.DateTime tdLastdate, int tnDatasessionid, int tnIgnoreamount, string tcSeriescode, string tcBackend, int tnSeriescorrelate, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, int tnSettleselect, int tnVoucherno, string tcCqddno, string tcClientcategory, string tcBankcode, int tnIncludefobal, string tcBranchFile, int tnClearbalance, int tnIncludemargin, int tnEntirebank, string tcClientbankcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcCashsettlementfilter, int tnEntireOperation, string tcOperationcode, int tnIgnoreAdhoc, int tnProducbreakup, int tnIgnoreNriclient, int tnNRILogic, object userState) {
+        public void payautoAsync(System.DateTime tdVoucherdate, System.DateTime tdEffectivedate, System.DateTime tdLastdate, int tnDatasessionid, int tnIgnoreamount, string tcSeriescode, string tcBackend, int tnSeriescorrelate, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, int tnSettleselect, int tnVoucherno, string tcCqddno, string tcClientcategory, string tcBankcode, int tnIncludefobal, string tcBranchFile, int tnClearbalance, int tnIncludemargin, int tnEntirebank, string tcClientbankcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcCashsettlementfilter, int tnEntireOperation, string tcOperationcode, int tnIgnoreAdhoc, int tnProducbreakup, int tnIgnoreNriclient, int tnNRILogic, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 // The two extra strings come back through out parameters. They start empty so the
@@ -336,7 +336,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public void payautoSaveAsync(System.DateTime tdVoucherdate, System.DateTime tdStartdate, string tcXmlFile, string tcSeriescode, string tcSeriestag, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcCashbankcode, string tcExchangecode, int tnCqddno, bool tlAutoBankpickup, int tnRtgsgeneratechequeno, string tcCliTransferfile, int tnProducbreakup, int tnPaymentpurpose, object userState) {
+        public void payautoSaveAsync(System.DateTime tdVoucherdate, System.DateTime tdStartdate, string tcXmlFile, string tcSeriescode, string tcSeriestag, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcCashbankcode, string tcExchangecode, int tnCqddno, bool tlAutoBankpickup, int tnRtgsgeneratechequeno, string tcCliTransferfile, int tnProducbreakup, int tnPaymentpurpose, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(delegate {
                 System.Exception _Exception = null;
                 // ResultVal starts empty and is sent as the second result of the completed event.

@@ -2,7 +2,7 @@ namespace FenraTo.DayToDayProxy {
   [System.CodeDom.Compiler.GeneratedCodeAttribute ("System.ServiceModel", "4.0.0.0")]
   [System.Diagnostics.DebuggerStepThroughAttribute()]
   public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<DayToDayService>, DayToDayService {
-    public void getExportBonusallocAsync (string tcXmlfile, string tcExchcode, string tcBooktypecode, int tnSettlement, System.DateTime tdUpdate, string tcScripcode, string tcTranBooktypecode, System.DateTime tdTransactiondate, System.DateTime tdDematdate, string tcNewScripcode, string tcNewScripname, string tcNewIsincode, string strOption, double tnBonusRate, bool tblAllocatebyqty, bool tlPOAstock, bool tlOnlyPOA, string tcPOABooktypecode, System.DateTime tdEntrydate, int tnStartratio, int tnEndratio, int tnAvoidfraction, int tnOpenSettlement, System.DateTime tdPOADate, int tnFundedstock, string tcFundedstockExch, string tcFundedstockBooktype, int tnFundedstockVallan, object userState) {
+    public void getExportBonusallocAsync (string tcXmlfile, string tcExchcode, string tcBooktypecode, int tnSettlement, System.DateTime tdUpdate, string tcScripcode, string tcTranBooktypecode, System.DateTime tdTransactiondate, System.DateTime tdDematdate, string tcNewScripcode, string tcNewScripname, string tcNewIsincode, string strOption, double tnBonusRate, bool tblAllocatebyqty, bool tlPOAstock, bool tlOnlyPOA, string tcPOABooktypecode, System.DateTime tdEntrydate, int tnStartratio, int tnEndratio, int tnAvoidfraction, int tnOpenSettlement, System.DateTime tdPOADate, int tnFundedstock, string tcFundedstockExch, string tcFundedstockBooktype, int tnFundedstockVallan, object userState = null) {
       if ((this.onBegingetExportBonusalloc == null)) {
         this.onBegingetExportBonusalloc = new System.Threading.SendOrPostCallback(this.OngetExportBonusallocCompleted);
       }
@@ -59,7 +59,7 @@ namespace FenraTo.DayToDayProxy {
       base.Channel.getExportBonusallocAsync(tcXmlfile, tcExchcode, tcBooktypecode, tnSettlement, tdUpdate, tcScripcode, tcTranBooktypecode, tdTransactiondate, tdDematdate, tcNewScripcode, tcNewScripname, tcNewIsincode, strOption, tnBonusRate, tblAllocatebyqty, tlPOAstock, tlOnlyPOA, tcPOABooktypecode, tdEntrydate, tnStartratio, tnEndratio, tnAvoidfraction, tnOpenSettlement, tdPOADate, tnFundedstock, tcFundedstockExch, tcFundedstockBooktype, tnFundedstockVallan, userState);
     }
     
-    public void getdetforBonusallocAsync (System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcExchange, string tcBooktypecode, int tnSettlement, string tcscripcode, int tnStartratio, int tnEndration, System.DateTime tdUptodt, int tnAvoidfraction, string strOption, bool tlAllocatebyqty, bool tlPoastock, int tnPoolaccount, System.DateTime tdStartdate, System.DateTime tdEnddate, System.Collections.Generic.List<Model.ScripDataSC> mScriplist, bool tbOnlyPOA, int tnAngleselection, bool tlOnlyPool, object userState) {
+    public void getdetforBonusallocAsync (System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcExchange, string tcBooktypecode, int tnSettlement, string tcscripcode, int tnStartratio, int tnEndration, System.DateTime tdUptodt, int tnAvoidfraction, string strOption, bool tlAllocatebyqty, bool tlPoastock, int tnPoolaccount, System.DateTime tdStartdate, System.DateTime tdEnddate, System.Collections.Generic.List<Model.ScripDataSC> mScriplist, bool tbOnlyPOA, int tnAngleselection, bool tlOnlyPool, object userState = null) {
       if ((this.ongetdetforBonusalloc == null)) {
         this.ongetdetforBonusalloc = new System.Threading.SendOrPostCallback(this.OngetdetforBonusallocCompleted);
       }
@@ -110,7 +110,7 @@ namespace FenraTo.DayToDayProxy {
       base.Channel.getdetforBonusallocAsync (mList, tcExchange, tcBooktypecode, tnSettlement, tcscripcode, tnStartratio, tnEndration, tdUptodt, tnAvoidfraction, strOption, tlAllocatebyqty, tlPoastock, tnPoolaccount, tdStartdate, tdEnddate, mScriplist, tbOnlyPOA, tnAngleselection, tlOnlyPool, userState);
     }
     
-    public void getLiquidbeesAsync (string tcXmlfilename, string tcExchange, string tcBooktypecode, int tnSettlement, string tcScripcode, System.DateTime tdUptodt, object userState) {
+    public void getLiquidbeesAsync (string tcXmlfilename, string tcExchange, string tcBooktypecode, int tnSettlement, string tcScripcode, System.DateTime tdUptodt, object userState = null) {
       if ((this.ongetLiquidbees == null)) {
         this.ongetLiquidbees = new System.Threading.SendOrPostCallback(this.OngetLiquidbeesCompleted);
       }
@@ -208,7 +208,7 @@ namespace FenraTo.DayToDayProxy {
       base.Channel.saveLiquidbeesAsync (tcXmlfile, tcExchcode, tcBooktypecode, tnSettlement, tdUpdate, tcScripcode, tcTranBooktypecode, userState);
     }
     
-    public void checkisinAsync (string tcisincode, string tcClientcode, string tcScripcode, object userState) {
+    public void checkisinAsync (string tcisincode, string tcClientcode, string tcScripcode, object userState = null) {
       if ((this.oncheckisin == null)) {
         this.oncheckisin = new System.Threading.SendOrPostCallback(this.OncheckisinCompleted);
       }
@@ -302,7 +302,7 @@ namespace FenraTo.DayToDayProxy {
       base.Channel.GetMasterdetforBonusallocAsync (userState);
     }
     
-    public void GetBankAccountAsync (string ClientCode, object userState) {
+    public void GetBankAccountAsync (string ClientCode, object userState = null) {
       if ((this.onGetBankAccount == null)) {
         this.onGetBankAccount = new System.Threading.SendOrPostCallback(this.OnGetBankAccountCompleted);
       }
@@ -361,332 +361,7 @@ namespace FenraTo.DayToDayProxy {
       base.Channel.GetBankAccountAsync (ClientCode, userState);
     }
     
-    public void GetReceiptRequestAsync (System.DateTime fromdate, System.DateTime todate, string tcReceiptstatus, string OptionType, string NoofRec, string tcMainString, string ExcelFileName, int tnEntirerefno, string tcReferencenumber, int nUniqAspID, object userState) {
-      if ((this.onGetReceiptRequest == null)) {
-        this.onGetReceiptRequest = new System.Threading.SendOrPostCallback(this.OnGetReceiptRequestCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
-        System.Action mAsynInvoke = delegate() {
-          try {
-            if (TwoTier) {
-              BLL.bllReceiptRequest mObjBll = new BLL.bllReceiptRequest (CurrentUserObj);
-              Model.clsZipFile mResult = mObjBll.GetReceiptRequest (fromdate, todate, tcReceiptstatus, OptionType, NoofRec, 
-                  tcMainString, ExcelFileName, tnEntirerefno, tcReferencenumber, nUniqAspID);
-              System.Exception _Exception = null;
-              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.getReceiptRequestCompleted != null)) {
-                        this.getReceiptRequestCompleted(this, new GetReceiptRequestCompletedEventArgs (new object[] {
-                          mResult
-                        }, _Exception, false, userState));
-                      }
-              }));
-            }
-            else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
-              Model.clsZipFile mResult = mObject.GetReceiptRequest (fromdate, todate, tcReceiptstatus, OptionType, NoofRec, 
-                  tcMainString, ExcelFileName, tnEntirerefno, tcReferencenumber, nUniqAspID);
-            System.Exception _Exception = null;
-            ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.getReceiptRequestCompleted != null)) {
-                      this.getReceiptRequestCompleted(this, new GetReceiptRequestCompletedEventArgs (new object[] {
-                        mResult
-                      }, _Exception, false, userState));
-                    }
-            }));
-              }
-            }
-            catch (System.Exception mException) {
-              System.Exception _Exception = mException;
-          System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.getReceiptRequestCompleted != null)) {
-                    this.getReceiptRequestCompleted(this, new GetReceiptRequestCompletedEventArgs(((object[])(null)), _Exception, false, userState));
-                  }
-          }));
-            }
-          };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
-      }
-      base.Channel.GetReceiptRequestAsync (fromdate, todate, tcReceiptstatus, OptionType, NoofRec, tcMainString, ExcelFileName, tnEntirerefno, tcReferencenumber, nUniqAspID, userState);
-    }
-    
-    public void GetClientReceiptRequestDetailsAsync (string ClientCode, int token, object userState) {
-      if ((this.onGetClientReceiptRequestDetails == null)) {
-        this.onGetClientReceiptRequestDetails = new System.Threading.SendOrPostCallback(this.OnGetClientReceiptRequestDetailsCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
-        System.Action mAsynInvoke = delegate() {
-          try {
-            if (TwoTier) {
-              BLL.bllReceiptRequest mObjBll = new BLL.bllReceiptRequest (CurrentUserObj);
-              Model.clsZipFile mResult = mObjBll.GetClientReceiptRequestDetails (ClientCode, token);
-              System.Exception _Exception = null;
-              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.getClientReceiptRequestDetailsCompleted != null)) {
-                        this.getClientReceiptRequestDetailsCompleted(this, new GetClientReceiptRequestDetailsCompletedEventArgs (new object[] {
-                          mResult
-                        }, _Exception, false, userState));
-                      }
-              }));
-            }
-            else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
-              Model.clsZipFile mResult = mObject.GetClientReceiptRequestDetails (ClientCode, token);
-            System.Exception _Exception = null;
-            ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.getClientReceiptRequestDetailsCompleted != null)) {
-                      this.getClientReceiptRequestDetailsCompleted(this, new GetClientReceiptRequestDetailsCompletedEventArgs (new object[] {
-                        mResult
-                      }, _Exception, false, userState));
-                    }
-            }));
-              }
-            }
-            catch (System.Exception mException) {
-              System.Exception _Exception = mException;
-          System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.getClientReceiptRequestDetailsCompleted != null)) {
-                    this.getClientReceiptRequestDetailsCompleted(this, new GetClientReceiptRequestDetailsCompletedEventArgs(((object[])(null)), _Exception, false, userState));
-                  }
-          }));
-            }
-          };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
-      }
-      base.Channel.GetClientReceiptRequestDetailsAsync (ClientCode, token, userState);
-    }
-    
-    public void GetReceiptRequestInitialDataAsync (System.DateTime From, System.DateTime To, string tcReceiptstatus, object userState) {
-      if ((this.onGetReceiptRequestInitialData == null)) {
-        this.onGetReceiptRequestInitialData = new System.Threading.SendOrPostCallback(this.OnGetReceiptRequestInitialDataCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
-        System.Action mAsynInvoke = delegate() {
-          try {
-            if (TwoTier) {
-              BLL.bllReceiptRequest mObjBll = new BLL.bllReceiptRequest (CurrentUserObj);
-              Model.clsZipFile mResult = mObjBll.GetReceiptRequestInitialData (From, To, tcReceiptstatus, "");
-              System.Exception _Exception = null;
-              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.getReceiptRequestInitialDataCompleted != null)) {
-                        this.getReceiptRequestInitialDataCompleted(this, new GetReceiptRequestInitialDataCompletedEventArgs (new object[] {
-                          mResult
-                        }, _Exception, false, userState));
-                      }
-              }));
-            }
-            else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
-              Model.clsZipFile mResult = mObject.GetReceiptRequestInitialData (From, To, tcReceiptstatus);
-            System.Exception _Exception = null;
-            ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.getReceiptRequestInitialDataCompleted != null)) {
-                      this.getReceiptRequestInitialDataCompleted(this, new GetReceiptRequestInitialDataCompletedEventArgs (new object[] {
-                        mResult
-                      }, _Exception, false, userState));
-                    }
-            }));
-              }
-            }
-            catch (System.Exception mException) {
-              System.Exception _Exception = mException;
-          System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.getReceiptRequestInitialDataCompleted != null)) {
-                    this.getReceiptRequestInitialDataCompleted(this, new GetReceiptRequestInitialDataCompletedEventArgs(((object[])(null)), _Exception, false, userState));
-                  }
-          }));
-            }
-          };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
-      }
-      base.Channel.GetReceiptRequestInitialDataAsync (From, To, tcReceiptstatus, userState);
-    }
-    
-    public void SetReceiptRequestAsync (string FileName, object userState) {
-      if ((this.onSetReceiptRequest == null)) {
-        this.onSetReceiptRequest = new System.Threading.SendOrPostCallback(this.OnSetReceiptRequestCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
-        System.Action mAsynInvoke = delegate() {
-          try {
-            if (TwoTier) {
-              BLL.bllReceiptRequest mObjBll = new BLL.bllReceiptRequest (CurrentUserObj);
-              int mResult = mObjBll.SetReceiptRequest (FileName);
-              System.Exception _Exception = null;
-              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.setReceiptRequestCompleted != null)) {
-                        this.setReceiptRequestCompleted(this, new SetReceiptRequestCompletedEventArgs (new object[] {
-                          mResult
-                        }, _Exception, false, userState));
-                      }
-              }));
-            }
-            else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
-              int mResult = mObject.SetReceiptRequest (FileName);
-            System.Exception _Exception = null;
-            ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.setReceiptRequestCompleted != null)) {
-                      this.setReceiptRequestCompleted(this, new SetReceiptRequestCompletedEventArgs (new object[] {
-                        mResult
-                      }, _Exception, false, userState));
-                    }
-            }));
-              }
-            }
-            catch (System.Exception mException) {
-              System.Exception _Exception = mException;
-          System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.setReceiptRequestCompleted != null)) {
-                    this.setReceiptRequestCompleted(this, new SetReceiptRequestCompletedEventArgs(((object[])(null)), _Exception, false, userState));
-                  }
-          }));
-            }
-          };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
-      }
-      base.Channel.SetReceiptRequestAsync (FileName, userState);
-    }
-    
-    public void BulkUpdateAsync (string StatusCond, string StatusUpdate, System.DateTime FrmDate, System.DateTime ToDate, int nUniqAspID, System.Collections.Generic.List<Model.ReceiptRequestEntity> _RecReq, object userState) {
-      if ((this.onBulkUpdate == null)) {
-        this.onBulkUpdate = new System.Threading.SendOrPostCallback(this.OnBulkUpdateCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
-        System.Action mAsynInvoke = delegate() {
-          try {
-            if (TwoTier) {
-              BLL.bllReceiptRequest mObjBll = new BLL.bllReceiptRequest (CurrentUserObj);
-              mObjBll.BulkUpdate (StatusCond, StatusUpdate, FrmDate, ToDate, nUniqAspID, _RecReq);
-              System.Exception _Exception = null;
-              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.bulkUpdateCompleted != null)) {
-                        this.bulkUpdateCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs (_Exception, false, userState));
-                      }
-              }));
-            }
-            else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
-              mObject.BulkUpdate (StatusCond, StatusUpdate, FrmDate, ToDate, nUniqAspID, _RecReq);
-            System.Exception _Exception = null;
-            ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.bulkUpdateCompleted != null)) {
-                      this.bulkUpdateCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs (_Exception, false, userState));
-                    }
-            }));
-              }
-            }
-            catch (System.Exception mException) {
-              System.Exception _Exception = mException;
-          System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.bulkUpdateCompleted != null)) {
-                    this.bulkUpdateCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs(_Exception, false, userState));
-                  }
-          }));
-            }
-          };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
-      }
-      base.Channel.BulkUpdateAsync (StatusCond, StatusUpdate, FrmDate, ToDate, nUniqAspID, _RecReq, userState);
-    }
-    
-    public void OTPNonConfSqOffsaveAsync (string tcSebimtfxmlfile, string tcProducttype, System.DateTime tdTransactiondate, int tnProductcode, string tcSqExchangecode, string tcSqBooktype, string tcSqBooktypecode, int tnSqSettlement, string tcSqExchangeOperation, object userState) {
-      if ((this.onBeginOTPNonConfSqOffsave == null)) {
-        this.onBeginOTPNonConfSqOffsave = new System.Threading.SendOrPostCallback(this.OnOTPNonConfSqOffsaveCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
-        System.Action mAsynInvoke = delegate() {
-          try {
-            if (TwoTier) {
-              BLL.bllPoaMarginPledgeRequest mObjBll = new BLL.bllPoaMarginPledgeRequest (CurrentUserObj);
-              System.Object mResult = mObjBll.OTPNonConfSqOffsave (tcSebimtfxmlfile, tcProducttype, tdTransactiondate, tnProductcode, 
-                  tcSqExchangecode, tcSqBooktype, tcSqBooktypecode, tnSqSettlement, tcSqExchangeOperation);
-              System.Exception _Exception = null;
-              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.oTPNonConfSqOffsaveCompleted != null)) {
-                        this.oTPNonConfSqOffsaveCompleted(this, new OTPNonConfSqOffsaveCompletedEventArgs (new object[] {
-                          mResult
-                        }, _Exception, false, userState));
-                      }
-              }));
-            }
-            else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
-              System.Object mResult = mObject.OTPNonConfSqOffsave (tcSebimtfxmlfile, tcProducttype, tdTransactiondate, tnProductcode, 
-                  tcSqExchangecode, tcSqBooktype, tcSqBooktypecode, tnSqSettlement, tcSqExchangeOperation);
-            System.Exception _Exception = null;
-            ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.oTPNonConfSqOffsaveCompleted != null)) {
-                      this.oTPNonConfSqOffsaveCompleted(this, new OTPNonConfSqOffsaveCompletedEventArgs (new object[] {
-                        mResult
-                      }, _Exception, false, userState));
-                    }
-            }));
-              }
-            }
-            catch (System.Exception mException) {
-              System.Exception _Exception = mException;
-          System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.oTPNonConfSqOffsaveCompleted != null)) {
-                    this.oTPNonConfSqOffsaveCompleted(this, new OTPNonConfSqOffsaveCompletedEventArgs(((object[])(null)), _Exception, false, userState));
-                  }
-          }));
-            }
-          };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
-      }
-      base.Channel.OTPNonConfSqOffsaveAsync (tcSebimtfxmlfile, tcProducttype, tdTransactiondate, tnProductcode, tcSqExchangecode, tcSqBooktype, tcSqBooktypecode, tnSqSettlement, tcSqExchangeOperation, userState);
-    }
-    
-    public void BulkEditSaveAsync (string tcXmlFile, System.DateTime FrmDate, System.DateTime ToDate, int nUniqAspID, object userState) {
-      if ((this.onBulkEditSave == null)) {
-        this.onBulkEditSave = new System.Threading.SendOrPostCallback(this.OnBulkEditSaveCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
-        System.Action mAsynInvoke = delegate() {
-          try {
-            if (TwoTier) {
-              BLL.bllReceiptRequest mObjBll = new BLL.bllReceiptRequest (CurrentUserObj);
-              mObjBll.BulkEditSave (tcXmlFile, FrmDate, ToDate, nUniqAspID);
-              System.Exception _Exception = null;
-              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.bulkEditSaveCompleted != null)) {
-                        this.bulkEditSaveCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs (_Exception, false, userState));
-                      }
-              }));
-            }
-            else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
-              mObject.BulkEditSave (tcXmlFile, FrmDate, ToDate, nUniqAspID);
-            System.Exception _Exception = null;
-            ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.bulkEditSaveCompleted != null)) {
-                      this.bulkEditSaveCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs (_Exception, false, userState));
-                    }
-            }));
-              }
-            }
-            catch (System.Exception mException) {
-              System.Exception _Exception = mException;
-          System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.bulkEditSaveCompleted != null)) {
-                    this.bulkEditSaveCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs(_Exception, false, userState));
-                  }
-          }));
-            }
-          };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
-      }
-      base.Channel.BulkEditSaveAsync (tcXmlFile, FrmDate, ToDate, nUniqAspID, userState);
-    }
-    
-    public void getImageAsync (string ClientCode, int token, object userState) {
+    public void getImageAsync (string ClientCode, int token, object userState = null) {
       if ((this.onGetImage == null)) {
         this.onGetImage = new System.Threading.SendOrPostCallback(this.OnGetImageCompleted);
       }
@@ -733,54 +408,7 @@ namespace FenraTo.DayToDayProxy {
       base.Channel.getImageAsync (ClientCode, token, userState);
     }
     
-    public void ImportUpdateAsync (string FileName, object userState) {
-      if ((this.onImportUpdate == null)) {
-        this.onImportUpdate = new System.Threading.SendOrPostCallback(this.OnImportUpdateCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
-        System.Action mAsynInvoke = delegate() {
-          try {
-            if (TwoTier) {
-              BLL.bllReceiptRequest mObjBll = new BLL.bllReceiptRequest (CurrentUserObj);
-              Model.clsZipFile mResult = mObjBll.ImportUpdate (FileName);
-              System.Exception _Exception = null;
-              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.importUpdateCompleted != null)) {
-                        this.importUpdateCompleted(this, new ImportUpdateCompletedEventArgs (new object[] {
-                          mResult
-                        }, _Exception, false, userState));
-                      }
-              }));
-            }
-            else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
-              Model.clsZipFile mResult = mObject.ImportUpdate (FileName);
-            System.Exception _Exception = null;
-            ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.importUpdateCompleted != null)) {
-                      this.importUpdateCompleted(this, new ImportUpdateCompletedEventArgs (new object[] {
-                        mResult
-                      }, _Exception, false, userState));
-                    }
-            }));
-              }
-            }
-            catch (System.Exception mException) {
-              System.Exception _Exception = mException;
-          System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.importUpdateCompleted != null)) {
-                    this.importUpdateCompleted(this, new ImportUpdateCompletedEventArgs(((object[])(null)), _Exception, false, userState));
-                  }
-          }));
-            }
-          };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
-      }
-      base.Channel.ImportUpdateAsync (FileName, userState);
-    }
-    
-    public void getColCashEquilanDetailsAsync (object userState) {
+    public void getColCashEquilanDetailsAsync (object userState = null) {
       if ((this.onGetColCashEquilanDetails == null)) {
         this.onGetColCashEquilanDetails = new System.Threading.SendOrPostCallback(this.OnGetColCashEquilanDetailsCompleted);
       }
@@ -825,102 +453,6 @@ namespace FenraTo.DayToDayProxy {
         return;
       }
       base.Channel.getColCashEquilanDetailsAsync (userState);
-    }
-    
-    public void ColCashEquilanGridDetailsAsync (string lcClienCode, string lcExchCode, string lcGroupCode, int lnProductCode, string OptionName, object userState) {
-      if ((this.onColCashEquilanGridDetails == null)) {
-        this.onColCashEquilanGridDetails = new System.Threading.SendOrPostCallback(this.OnColCashEquilanGridDetailsCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
-        System.Action mAsynInvoke = delegate() {
-          try {
-            if (TwoTier) {
-              BLL.bllCashEquivalents mObjBll = new BLL.bllCashEquivalents (CurrentUserObj);
-              Model.clsZipFile mResult = mObjBll.ColCashEquilanGridDetails (lcClienCode, lcExchCode, lcGroupCode, lnProductCode, 
-                  OptionName);
-              System.Exception _Exception = null;
-              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.colCashEquilanGridDetailsCompleted != null)) {
-                        this.colCashEquilanGridDetailsCompleted(this, new ColCashEquilanGridDetailsCompletedEventArgs (new object[] {
-                          mResult
-                        }, _Exception, false, userState));
-                      }
-              }));
-            }
-            else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
-              Model.clsZipFile mResult = mObject.ColCashEquilanGridDetails (lcClienCode, lcExchCode, lcGroupCode, lnProductCode, 
-                  OptionName);
-            System.Exception _Exception = null;
-            ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.colCashEquilanGridDetailsCompleted != null)) {
-                      this.colCashEquilanGridDetailsCompleted(this, new ColCashEquilanGridDetailsCompletedEventArgs (new object[] {
-                        mResult
-                      }, _Exception, false, userState));
-                    }
-            }));
-              }
-            }
-            catch (System.Exception mException) {
-              System.Exception _Exception = mException;
-          System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.colCashEquilanGridDetailsCompleted != null)) {
-                    this.colCashEquilanGridDetailsCompleted(this, new ColCashEquilanGridDetailsCompletedEventArgs(((object[])(null)), _Exception, false, userState));
-                  }
-          }));
-            }
-          };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
-      }
-      base.Channel.ColCashEquilanGridDetailsAsync (lcClienCode, lcExchCode, lcGroupCode, lnProductCode, OptionName, userState);
-    }
-    
-    public void UpdCashEquApprlAsync (string CashEqulFile, string OptionName, object userState) {
-      if ((this.onUpdCashEquApprl == null)) {
-        this.onUpdCashEquApprl = new System.Threading.SendOrPostCallback(this.OnUpdCashEquApprlCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
-        System.Action mAsynInvoke = delegate() {
-          try {
-            if (TwoTier) {
-              BLL.bllCashEquivalents mObjBll = new BLL.bllCashEquivalents (CurrentUserObj);
-              string mResult = mObjBll.UpdCashEquApprl (CashEqulFile, OptionName);
-              System.Exception _Exception = null;
-              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.updCashEquApprlCompleted != null)) {
-                        this.updCashEquApprlCompleted(this, new UpdCashEquApprlCompletedEventArgs (new object[] {
-                          mResult
-                        }, _Exception, false, userState));
-                      }
-              }));
-            }
-            else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
-              string mResult = mObject.UpdCashEquApprl (CashEqulFile, OptionName);
-            System.Exception _Exception = null;
-            ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.updCashEquApprlCompleted != null)) {
-                      this.updCashEquApprlCompleted(this, new UpdCashEquApprlCompletedEventArgs (new object[] {
-                        mResult
-                      }, _Exception, false, userState));
-                    }
-            }));
-              }
-            }
-            catch (System.Exception mException) {
-              System.Exception _Exception = mException;
-          System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.updCashEquApprlCompleted != null)) {
-                    this.updCashEquApprlCompleted(this, new UpdCashEquApprlCompletedEventArgs(((object[])(null)), _Exception, false, userState));
-                  }
-          }));
-            }
-          };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
-      }
-      base.Channel.UpdCashEquApprlAsync (CashEqulFile, OptionName, userState);
     }
   }
 }

@@ -15,7 +15,7 @@ namespace FenraTo.DayToDayProxy {
         /// Runs on a thread-pool task and returns at once. The result, or the caught exception,
         /// reaches getCompanyDetailsCompleted on the screen thread.
         /// </summary>
-        public void getCompanyDetailsAsync(string tcMainstring, object userState) {
+        public void getCompanyDetailsAsync(string tcMainstring, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -62,7 +62,7 @@ namespace FenraTo.DayToDayProxy {
         /// Fetches institutional client rows for the confirmation sheet. The filters and
         /// tnAnglselection are passed through unchanged to whichever tier runs the call.
         /// </summary>
-        public void InstXLSGetClientAsync(string tcClientFilter, System.DateTime tdTransactiondate, int tnAnglselection, string tcContractselfilter, string tcCashclientfilter, string tcfoclientfilter, object userState) {
+        public void InstXLSGetClientAsync(string tcClientFilter, System.DateTime tdTransactiondate, int tnAnglselection, string tcContractselfilter, string tcCashclientfilter, string tcfoclientfilter, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -100,7 +100,7 @@ namespace FenraTo.DayToDayProxy {
         /// Builds the confirmation workbooks for the selected clients and, depending on tlSendMail,
         /// mails them. The result is a list of files rather than a single one.
         /// </summary>
-        public void InstexcelreportAsync(System.Collections.Generic.List<Model.getFIIXLSClientDetail> vFIISelected, System.DateTime tdTransactiondate, int tnAnglselection, string tcContractselfilter, string tcFamilyfilter, string tcCashclientfilter, string tcfoclientfilter, string tcFromEmailId, string tcSubject, string tcEmailBody, bool tlSendMail, bool ClubExcel, string tcToEmailId, object userState) {
+        public void InstexcelreportAsync(System.Collections.Generic.List<Model.getFIIXLSClientDetail> vFIISelected, System.DateTime tdTransactiondate, int tnAnglselection, string tcContractselfilter, string tcFamilyfilter, string tcCashclientfilter, string tcfoclientfilter, string tcFromEmailId, string tcSubject, string tcEmailBody, bool tlSendMail, bool ClubExcel, string tcToEmailId, object userState = null) {
             // The vFIISelected list is captured by the task, so a caller that changes it before
             // the task runs changes what is sent.
             System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -140,7 +140,7 @@ namespace FenraTo.DayToDayProxy {
         /// Looks up the family master for the confirmation screen by lcSearchstring and
         /// lcSubString.
         /// </summary>
-        public void getFIIXLSFamilyMasterAsync(string lcSearchstring, string lcSubString, object userState) {
+        public void getFIIXLSFamilyMasterAsync(string lcSearchstring, string lcSubString, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -176,7 +176,7 @@ namespace FenraTo.DayToDayProxy {
         /// Takes no arguments. The local path calls getMasterDtls on the SMS charges layer while
         /// the remote operation is named getSmsMasterDtls, so match them by role, not by name.
         /// </summary>
-        public void getSmsMasterDtlsAsync(object userState) {
+        public void getSmsMasterDtlsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -211,7 +211,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Loads SMS client details filtered by tcMainString.
         /// </summary>
-        public void getSmsClientDtlsAsync(string tcMainString, object userState) {
+        public void getSmsClientDtlsAsync(string tcMainString, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -247,7 +247,7 @@ namespace FenraTo.DayToDayProxy {
         /// Posts the SMS charge journal. Every argument is forwarded in the same order to both
         /// tiers, so a reordering on one side only would silently swap values of the same type.
         /// </summary>
-        public void GenerateSmsChargesAsync(System.DateTime tdJournaldate, string tcSpecialjv, string tcSeriescode, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcCreditAccount, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, int tnFilegeneration, object userState) {
+        public void GenerateSmsChargesAsync(System.DateTime tdJournaldate, string tcSpecialjv, string tcSeriescode, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcCreditAccount, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, int tnFilegeneration, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -283,7 +283,7 @@ namespace FenraTo.DayToDayProxy {
         /// The remote operation keeps the spelling GetFirmNUmber while the local one is
         /// GetFirmNumber. Renaming either breaks that path only.
         /// </summary>
-        public void GetFirmNUmberAsync(object userState) {
+        public void GetFirmNUmberAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -318,7 +318,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Loads the transfer details between the finance arm and the broking arm, with no filter.
         /// </summary>
-        public void getNBFCtoSecuritiesDetailsAsync(object userState) {
+        public void getNBFCtoSecuritiesDetailsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -353,7 +353,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Same as the unfiltered load, but limited by the firm value.
         /// </summary>
-        public void getNBFCtoSecuritiesDetailsFilterAsync(string firm, object userState) {
+        public void getNBFCtoSecuritiesDetailsFilterAsync(string firm, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -389,7 +389,7 @@ namespace FenraTo.DayToDayProxy {
         /// The nbfc model object is captured by the task and read when the task runs, not when this
         /// method is called.
         /// </summary>
-        public void GetNBFCtoSecurityAsync(Model.ModNBFCtoSecurities nbfc, object userState) {
+        public void GetNBFCtoSecurityAsync(Model.ModNBFCtoSecurities nbfc, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -426,7 +426,7 @@ namespace FenraTo.DayToDayProxy {
         /// Imports the transfer file and posts matching vouchers on both the finance arm and the
         /// broking arm. The outcome comes back as a string, not a file.
         /// </summary>
-        public void insertNBFCtoSecurityAsync(string icimportfile, string icnbfcfile, string icsecuritiesfile, string icfiledirectory, string icnbfcvoucherseries, string icnbfcexchange, double innbfcvoucherno, System.DateTime idnbfcvoucherdate, string icnbfccashbank, string icnbfcchequenumber, string icnbfcnarrationline1, string icnbfcnarrationline2, string icnbfcnarrationline3, string icnbfcnarrationline4, string icsecuritiesfirmnumber, string icsecuritiesvoucherseries, string icsecuritiesexchange, double insecuritiesvoucherno, System.DateTime idsecuritiesvoucherdate, string icsecuritiescashbank, string icsecuritiesnarrationline1, string icsecuritiesnarrationline2, string icsecuritiesnarrationline3, string icsecuritiesnarrationline4, string icexportbankformat, string icnbfcshortcode, string icnbfcbankaccountnumber, string icnbfcbankbranch, string icsecuritiesbankaccountnumber, string icnbfctransfer, long NNbfcBreakupValue, long NNbfcMinimumBalance, string tcOption, int tnPurpose, int tnautomarkbankreco, object userState) {
+        public void insertNBFCtoSecurityAsync(string icimportfile, string icnbfcfile, string icsecuritiesfile, string icfiledirectory, string icnbfcvoucherseries, string icnbfcexchange, double innbfcvoucherno, System.DateTime idnbfcvoucherdate, string icnbfccashbank, string icnbfcchequenumber, string icnbfcnarrationline1, string icnbfcnarrationline2, string icnbfcnarrationline3, string icnbfcnarrationline4, string icsecuritiesfirmnumber, string icsecuritiesvoucherseries, string icsecuritiesexchange, double insecuritiesvoucherno, System.DateTime idsecuritiesvoucherdate, string icsecuritiescashbank, string icsecuritiesnarrationline1, string icsecuritiesnarrationline2, string icsecuritiesnarrationline3, string icsecuritiesnarrationline4, string icexportbankformat, string icnbfcshortcode, string icnbfcbankaccountnumber, string icnbfcbankbranch, string icsecuritiesbankaccountnumber, string icnbfctransfer, long NNbfcBreakupValue, long NNbfcMinimumBalance, string tcOption, int tnPurpose, int tnautomarkbankreco, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 // This stays null on failure, so handlers must check the error before reading the
@@ -467,7 +467,7 @@ namespace FenraTo.DayToDayProxy {
         /// Looks up the cheque or DD for a voucher. Besides the main result it returns the cheque
         /// number and the cash amount.
         /// </summary>
-        public void GetChequeDDAsync(string tcAccounttype, string tcCashbankcode, string tcSeriescode, int tnVoucherno, object userState) {
+        public void GetChequeDDAsync(string tcAccounttype, string tcCashbankcode, string tcSeriescode, int tnVoucherno, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -514,7 +514,7 @@ namespace FenraTo.DayToDayProxy {
         /// Audits receipt requests between the two dates for one operator. tnEntireOperator is
         /// passed through as given.
         /// </summary>
-        public void AuditReceiptRequestAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, int tnEntireOperator, object userState) {
+        public void AuditReceiptRequestAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, int tnEntireOperator, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -550,7 +550,7 @@ namespace FenraTo.DayToDayProxy {
         /// Updates delivery status from the named file. FileName is sent unchanged to whichever
         /// tier runs.
         /// </summary>
-        public void ChangeDeliveryStatusAsync(string FileName, object userState) {
+        public void ChangeDeliveryStatusAsync(string FileName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -622,7 +622,7 @@ namespace FenraTo.DayToDayProxy {
         /// Applies the defaulter tag to every code in lstDefaulter. The list is read by the task
         /// after this method returns, and the outcome comes back as a string.
         /// </summary>
-        public void updateDefTagAsync(System.Collections.Generic.List<string> lstDefaulter, object userState) {
+        public void updateDefTagAsync(System.Collections.Generic.List<string> lstDefaulter, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -658,7 +658,7 @@ namespace FenraTo.DayToDayProxy {
         /// Lists short-margin clients between ldStartDate and ldEndDate. The range is not checked
         /// here; the dates go through as given.
         /// </summary>
-        public void getShortMarginCliAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, object userState) {
+        public void getShortMarginCliAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;

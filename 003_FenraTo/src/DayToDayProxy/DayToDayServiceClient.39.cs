@@ -8,7 +8,7 @@ namespace FenraTo.DayToDayProxy {
         /// the caller only through the event, never as a return value. Every Async method in this
         /// class follows the same shape, so a change to the pattern belongs in all of them.
         /// </summary>
-        public void PoabenformulaAsync(int tnDatasessionid, int tnAngleselection, System.DateTime tdTransactiondate, System.DateTime tdEffectivedate, System.DateTime tdFinupto, int tnIgnoreamount, string tcDematsettlementfilter, string tcBackend, short tnDisplayledgerbalances, short tnClearbalance, short tnIgnorefirmnumber, string tcFirmfilter, short tnIncludefobal, string tcBranchFilter, string tcDematdetails, int tnIncludemargin, string tcCashsettlementfilter, double tnHaircut, double tnIgnorevalfactor, string tcXmlFile, System.DateTime tdPoadate, int tnTransfermodeclearance, System.DateTime tdSpandate, int tnIgnoreSebimtf, object userState) {
+        public void PoabenformulaAsync(int tnDatasessionid, int tnAngleselection, System.DateTime tdTransactiondate, System.DateTime tdEffectivedate, System.DateTime tdFinupto, int tnIgnoreamount, string tcDematsettlementfilter, string tcBackend, short tnDisplayledgerbalances, short tnClearbalance, short tnIgnorefirmnumber, string tcFirmfilter, short tnIncludefobal, string tcBranchFilter, string tcDematdetails, int tnIncludemargin, string tcCashsettlementfilter, double tnHaircut, double tnIgnorevalfactor, string tcXmlFile, System.DateTime tdPoadate, int tnTransfermodeclearance, System.DateTime tdSpandate, int tnIgnoreSebimtf, object userState = null) {
             // Task.Factory.StartNew uses the default scheduler, so the work never runs on the UI
             // thread and never blocks it. The returned task is not kept, so nothing here can wait
             // on it or cancel it.
@@ -97,7 +97,7 @@ namespace FenraTo.DayToDayProxy {
         /// Builds the POA-to-market instruction file. It has two outputs: the zip result and an
         /// output-type string.
         /// </summary>
-        public void getDospoatomarketinstructionAsync(string tcFilename, System.DateTime tdPoadate, string tcDpid, string tcTransfercritieria, System.DateTime tdExecutiondate, string CheqSeries, int tnFileType, int tncopies, string tcfilename, object userState) {
+        public void getDospoatomarketinstructionAsync(string tcFilename, System.DateTime tdPoadate, string tcDpid, string tcTransfercritieria, System.DateTime tdExecutiondate, string CheqSeries, int tnFileType, int tncopies, string tcfilename, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile mResult;
                 string p_OutputType;
@@ -139,7 +139,7 @@ namespace FenraTo.DayToDayProxy {
         /// Builds the POA-to-beneficiary instruction file. It follows the same two-output pattern
         /// as the market instruction, plus an extra-line count.
         /// </summary>
-        public void getDospoatobeninstructionAsync(string tcdwFilename, System.DateTime tdPoadate, string tcDpid, string tcDepository, System.DateTime tdExecutiondate, string tcBendpcode, int tnFileType, int tncopies, string tcfilename, int tnExtraLine, object userState) {
+        public void getDospoatobeninstructionAsync(string tcdwFilename, System.DateTime tdPoadate, string tcDpid, string tcDepository, System.DateTime tdExecutiondate, string tcBendpcode, int tnFileType, int tncopies, string tcfilename, int tnExtraLine, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile mResult;
                 string p_OutputType;
@@ -175,7 +175,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Fetches the details for one scrip code, packed in a clsZipFile.
         /// </summary>
-        public void getScripwisedetailsAsync(string ScripCode, object userState) {
+        public void getScripwisedetailsAsync(string ScripCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile mResult;
                 System.Exception _Exception = null;
@@ -207,7 +207,7 @@ namespace FenraTo.DayToDayProxy {
         /// Saves a set of physical share records from a list of distinctive numbers. The result
         /// string comes straight from the business layer or the service.
         /// </summary>
-        public void SaveInsertPhysicalAsync(System.Collections.Generic.List<Model.DistinctiveNumbrs> listDistinctiveDet, Model.modInsertShareIOdetailsparam param, object userState) {
+        public void SaveInsertPhysicalAsync(System.Collections.Generic.List<Model.DistinctiveNumbrs> listDistinctiveDet, Model.modInsertShareIOdetailsparam param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string mResult;
                 System.Exception _Exception = null;
@@ -239,7 +239,7 @@ namespace FenraTo.DayToDayProxy {
         /// Fetches demat details per scrip. tnAngleSelction is passed through unchanged on both
         /// paths.
         /// </summary>
-        public void getSharesDematDetailsAsync(Model.ScripWiseDematDetailsparam param, int tnAngleSelction, object userState) {
+        public void getSharesDematDetailsAsync(Model.ScripWiseDematDetailsparam param, int tnAngleSelction, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile mResult;
                 System.Exception _Exception = null;
@@ -272,7 +272,7 @@ namespace FenraTo.DayToDayProxy {
         /// argument that the service signature does not have, so the two call shapes differ by one
         /// parameter.
         /// </summary>
-        public void InsertScripDataAsync(string fileName, string tcExchange, string tcSettlement, System.DateTime tdTransactionDate, int tnUniqueMenuID, object userState) {
+        public void InsertScripDataAsync(string fileName, string tcExchange, string tcSettlement, System.DateTime tdTransactionDate, int tnUniqueMenuID, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string mResult;
                 System.Exception _Exception = null;
@@ -307,7 +307,7 @@ namespace FenraTo.DayToDayProxy {
         /// instance fields RoleButtonArrey and RoleButton from a background thread, so two
         /// overlapping role checks on one client write to the same fields.
         /// </summary>
-        public void CheckRoleAsync(object userState) {
+        public void CheckRoleAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string mResult;
                 System.Exception _Exception = null;
@@ -347,7 +347,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Validates the selected exchange settlement and reports the result as a string.
         /// </summary>
-        public void CheckSettlementAsync(Model.getSettlementMaster SelectedBseEXchItem, object userState) {
+        public void CheckSettlementAsync(Model.getSettlementMaster SelectedBseEXchItem, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string mResult;
                 System.Exception _Exception = null;
@@ -380,7 +380,7 @@ namespace FenraTo.DayToDayProxy {
         /// RoleButton fields. Running it at the same time as CheckRoleAsync lets one overwrite the
         /// other's buttons.
         /// </summary>
-        public void CheckRoleOpeningBooksAsync(object userState) {
+        public void CheckRoleOpeningBooksAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string mResult;
                 System.Exception _Exception = null;
@@ -413,7 +413,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Fetches the opening stock details for the given parameters.
         /// </summary>
-        public void getOpeningStockdetailsAsync(Model.modOpeningStockparam param, object userState) {
+        public void getOpeningStockdetailsAsync(Model.modOpeningStockparam param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile mResult;
                 System.Exception _Exception = null;
@@ -445,7 +445,7 @@ namespace FenraTo.DayToDayProxy {
         /// Saves the opening-stock portfolio. The deleted items and the current scrip list are sent
         /// together so that a single call applies both.
         /// </summary>
-        public void savePortfolioAsync(System.Collections.Generic.List<Model.modOpeningStock> listdeleteditems, System.Collections.Generic.List<Model.modOpeningStock> listscrip, Model.modOpeningStockparam param, object userState) {
+        public void savePortfolioAsync(System.Collections.Generic.List<Model.modOpeningStock> listdeleteditems, System.Collections.Generic.List<Model.modOpeningStock> listscrip, Model.modOpeningStockparam param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string mResult;
                 System.Exception _Exception = null;
@@ -476,7 +476,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Searches the cash company master by substring and returns the matches in a clsZipFile.
         /// </summary>
-        public void SearchCashCompanyMasterAsync(string lcSubString, object userState) {
+        public void SearchCashCompanyMasterAsync(string lcSubString, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile mResult;
                 System.Exception _Exception = null;
@@ -507,7 +507,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Fetches internal close-out details for the given parameters.
         /// </summary>
-        public void getInternalCloseOutDetailsAsync(Model.modInternalCloseOutparam param, object userState) {
+        public void getInternalCloseOutDetailsAsync(Model.modInternalCloseOutparam param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile mResult;
                 System.Exception _Exception = null;
@@ -538,7 +538,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Saves the internal close-out rows along with their parameters.
         /// </summary>
-        public void SaveinternalCloseOutAsync(System.Collections.Generic.List<Model.InternalCloseOutDetails> listinternalCloseOut, Model.modInternalCloseOutparam param, object userState) {
+        public void SaveinternalCloseOutAsync(System.Collections.Generic.List<Model.InternalCloseOutDetails> listinternalCloseOut, Model.modInternalCloseOutparam param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string mResult;
                 System.Exception _Exception = null;
@@ -569,7 +569,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Fetches NBFC-to-POA details.
         /// </summary>
-        public void getNBFCtoPOAdetailsAsync(Model.modNBFCtoPOAparam param, object userState) {
+        public void getNBFCtoPOAdetailsAsync(Model.modNBFCtoPOAparam param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile mResult;
                 System.Exception _Exception = null;
@@ -600,7 +600,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Saves NBFC-to-POA data from the named file.
         /// </summary>
-        public void SaveNBFCtoPOAAsync(string fileName, object userState) {
+        public void SaveNBFCtoPOAAsync(string fileName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 string mResult;
                 System.Exception _Exception = null;
@@ -632,7 +632,7 @@ namespace FenraTo.DayToDayProxy {
         /// Fetches buy-in data. The local business method is named GetBuyInData, while the service
         /// operation and the event are named getBuyInBookType.
         /// </summary>
-        public void getBuyInBookTypeAsync(Model.BuyInReversalparam param, object userState) {
+        public void getBuyInBookTypeAsync(Model.BuyInReversalparam param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate() {
                 Model.clsZipFile mResult;
                 System.Exception _Exception = null;

@@ -12,7 +12,7 @@ namespace FenraTo.DayToDayProxy {
         /// the UI thread, with userState passed through so callers can tell overlapping calls
         /// apart.
         /// </summary>
-        public void SaveBuyinReversalAsync(System.Collections.Generic.List<Model.BuyInReversal> listBuyinRev, Model.BuyInReversalparam param, object userState) {
+        public void SaveBuyinReversalAsync(System.Collections.Generic.List<Model.BuyInReversal> listBuyinRev, Model.BuyInReversalparam param, object userState = null) {
             // The pool thread keeps the UI responsive during the save. The lambda captures the
             // arguments by reference, so a caller that changes listBuyinRev or param before the
             // work item runs changes what gets saved.
@@ -64,7 +64,7 @@ namespace FenraTo.DayToDayProxy {
         /// Follows the same pattern as SaveBuyinReversalAsync. The result is a Model.clsZipFile, or
         /// null when the call throws.
         /// </summary>
-        public void getBentoBendetailsAsync(System.Collections.Generic.List<Model.BranchHoldDetails> filterBranchcode, Model.modNBFCtoPOAparam param, object userState) {
+        public void getBentoBendetailsAsync(System.Collections.Generic.List<Model.BranchHoldDetails> filterBranchcode, Model.modNBFCtoPOAparam param, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -97,7 +97,7 @@ namespace FenraTo.DayToDayProxy {
         /// tlProductwiseentry is passed to both paths unchanged. The returned string is left for
         /// the handler to read.
         /// </summary>
-        public void SaveBentoBenAsync(string fileName, bool tlProductwiseentry, object userState) {
+        public void SaveBentoBenAsync(string fileName, bool tlProductwiseentry, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -130,7 +130,7 @@ namespace FenraTo.DayToDayProxy {
         /// Returns two results: the zip file and the RoleButton list. The event args array keeps
         /// that order, so Results[0] is the file and Results[1] is the list.
         /// </summary>
-        public void getCustodialMarkupdetailsAsync(Model.modCustodialMarkUnmarkparam param, object userState) {
+        public void getCustodialMarkupdetailsAsync(Model.modCustodialMarkUnmarkparam param, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -167,7 +167,7 @@ namespace FenraTo.DayToDayProxy {
             });
         }
         
-        public void SaveCustodialMarkAsync(System.Collections.Generic.List<Model.MarkUnmarkDetails> listMarkUnmark, Model.modCustodialMarkUnmarkparam param, object userState) {
+        public void SaveCustodialMarkAsync(System.Collections.Generic.List<Model.MarkUnmarkDetails> listMarkUnmark, Model.modCustodialMarkUnmarkparam param, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -199,7 +199,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// The maker-checker data fetch follows the same pattern, with a zip-file result.
         /// </summary>
-        public void getJVCheckerMakerDataAsync(Model.modMakerCheckerClearanceparam param, object userState) {
+        public void getJVCheckerMakerDataAsync(Model.modMakerCheckerClearanceparam param, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -232,7 +232,7 @@ namespace FenraTo.DayToDayProxy {
         /// indeleteanswer and icjvdetail are passed through to both paths unchanged and are not
         /// checked here.
         /// </summary>
-        public void InsertMakerCheckerAsync(int indeleteanswer, string icjvdetail, object userState) {
+        public void InsertMakerCheckerAsync(int indeleteanswer, string icjvdetail, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -265,7 +265,7 @@ namespace FenraTo.DayToDayProxy {
         /// Fetching the pledge summary uses the unpledge-request BLL class in two-tier mode, as do
         /// the other pledge calls below.
         /// </summary>
-        public void getpledgeSummaryDetailsAsync(Model.modPledgeRequestparam param, object userState) {
+        public void getpledgeSummaryDetailsAsync(Model.modPledgeRequestparam param, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -298,7 +298,7 @@ namespace FenraTo.DayToDayProxy {
         /// Saves from a file name. Both paths get only the name, so in two-tier mode it is resolved
         /// by the local process, and otherwise by the service.
         /// </summary>
-        public void SavepledgeSummaryDetailsAsync(string fileName, object userState) {
+        public void SavepledgeSummaryDetailsAsync(string fileName, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -331,7 +331,7 @@ namespace FenraTo.DayToDayProxy {
         /// Same shape as SavepledgeSummaryDetailsAsync: a file name goes in and a string result
         /// comes back.
         /// </summary>
-        public void SavePledgeResponceAsync(string fileName, object userState) {
+        public void SavePledgeResponceAsync(string fileName, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -363,7 +363,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// tcoption goes straight to GetPledgeDetails on either path.
         /// </summary>
-        public void GetPledgeDetailsAsync(string tcoption, object userState) {
+        public void GetPledgeDetailsAsync(string tcoption, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -395,7 +395,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Same shape as getpledgeSummaryDetailsAsync, taking the same parameter type.
         /// </summary>
-        public void getUnpledgeReqDetailsAsync(Model.modPledgeRequestparam param, object userState) {
+        public void getUnpledgeReqDetailsAsync(Model.modPledgeRequestparam param, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -427,7 +427,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// The update is driven by fileName alone and returns a string.
         /// </summary>
-        public void UpdateUnpledgerequestAsync(string fileName, object userState) {
+        public void UpdateUnpledgerequestAsync(string fileName, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -459,7 +459,7 @@ namespace FenraTo.DayToDayProxy {
         /// <summary>
         /// Fetches stock transfer details and returns the data as a zip file, or null on failure.
         /// </summary>
-        public void getInsertStockDetailsAsync(Model.InsertStockTransferparam param, object userState) {
+        public void getInsertStockDetailsAsync(Model.InsertStockTransferparam param, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -492,7 +492,7 @@ namespace FenraTo.DayToDayProxy {
         /// Both lists and param are passed together on either path, and the argument order is the
         /// same for the BLL and the proxy.
         /// </summary>
-        public void SaveInsertStockDetailsAsync(System.Collections.Generic.List<Model.InsertStockDetails> lstInsertStockDetails, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listallocategrid, Model.InsertStockTransferparam param, object userState) {
+        public void SaveInsertStockDetailsAsync(System.Collections.Generic.List<Model.InsertStockDetails> lstInsertStockDetails, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listallocategrid, Model.InsertStockTransferparam param, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -525,7 +525,7 @@ namespace FenraTo.DayToDayProxy {
         /// Returns four results, in this order: the zip file, the output file name, lozip and
         /// JvOutFile. The event args array keeps that order.
         /// </summary>
-        public void ChequeBounceChargesDetailsAsync(Model.getTurnChargesRefund param, object userState) {
+        public void ChequeBounceChargesDetailsAsync(Model.getTurnChargesRefund param, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -566,7 +566,7 @@ namespace FenraTo.DayToDayProxy {
         /// Returns the zip result and JvOutFile as Results[0] and Results[1]. tcChequexmlfile goes
         /// through unchanged on both paths.
         /// </summary>
-        public void SaveChequeBounceChargesDetailsAsync(Model.getTurnChargesRefund param, string tcChequexmlfile, object userState) {
+        public void SaveChequeBounceChargesDetailsAsync(Model.getTurnChargesRefund param, string tcChequexmlfile, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -605,7 +605,7 @@ namespace FenraTo.DayToDayProxy {
         /// Takes no inputs. Like the custodial fetch, it reports the zip file and the RoleButton
         /// list, in that order.
         /// </summary>
-        public void RefreshNBFCValScAsync(object userState) {
+        public void RefreshNBFCValScAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -643,7 +643,7 @@ namespace FenraTo.DayToDayProxy {
         /// The local path calls NBFCFile and the remote path calls NBFCDataSave. Both get the XML
         /// file name and return a string.
         /// </summary>
-        public void NBFCDataSaveAsync(string XmlFileName, object userState) {
+        public void NBFCDataSaveAsync(string XmlFileName, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;
@@ -676,7 +676,7 @@ namespace FenraTo.DayToDayProxy {
         /// All four filters go through in the same order on both paths. tnSettlement is an int, so
         /// the caller chooses the settlement number.
         /// </summary>
-        public void getStrikePriceDtlsAsync(string tcExchangeCode, string tcBookType, int tnSettlement, string tcCompCode, object userState) {
+        public void getStrikePriceDtlsAsync(string tcExchangeCode, string tcBookType, int tnSettlement, string tcCompCode, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
                 DayToDayServiceClient wcfProxy;

@@ -100,154 +100,6 @@ namespace FenraTo.MISReportProxy {
             });
         }
 
-        public void GetFilterDataAsync(int tnignoreswprov, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.GetFilterDataWork(tnignoreswprov, userState);
-            });
-        }
-
-        public void GetProbablespanDetailsAsync(System.DateTime tdStartdate, System.DateTime tdEndDate, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.GetProbablespanDetailsWork(tdStartdate, tdEndDate, userState);
-            });
-        }
-
-        public void getAFLFileExportAsync(System.DateTime tdTransactionDate, System.DateTime tdFinancialDate, string tcSegmenttype, string tcFileName, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getAFLFileExportWork(tdTransactionDate, tdFinancialDate, tcSegmenttype, tcFileName, userState);
-            });
-        }
-
-        public void getAuditMFNotionalAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getAuditMFNotionalWork(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, userState);
-            });
-        }
-
-        public void getAuditTerminalBrokAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getAuditTerminalBrokWork(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, userState);
-            });
-        }
-
-        public void getAuditStateDetailsAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getAuditStateDetailsWork(tdAuditstartdate, tdAuditenddate, tcAccountcode, userState);
-            });
-        }
-
-        public void getAuditBenMasterAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getAuditBenMasterWork(tdAuditstartdate, tdAuditenddate, tcAccountcode, userState);
-            });
-        }
-
-        public void getAuditLockTableAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getAuditLockTableWork(tdAuditstartdate, tdAuditenddate, tcAccountcode, userState);
-            });
-        }
-
-        public void getAuditOpeningBalAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getAuditOpeningBalWork(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, userState);
-            });
-        }
-
-        public void getAuditHavalaAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getAuditHavalaWork(tdAuditstartdate, tdAuditenddate, tcAccountcode, userState);
-            });
-        }
-
-        public void getAuditBillSumAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getAuditBillSumWork(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, userState);
-            });
-        }
-
-        public void getAuditNoDeliveryAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getAuditNoDeliveryWork(tdAuditstartdate, tdAuditenddate, tcAccountcode, userState);
-            });
-        }
-
-        public void getHrtBlockAuditAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, string OptionType, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getHrtBlockAuditWork(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, OptionType, userState);
-            });
-        }
-
-        /// <summary>
-        /// The report parameter object is shared with the background task, not copied by this
-        /// method.
-        /// </summary>
-        public void getEmailregisterAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getEmailregisterWork(vmodSMSDetailReportparam, userState);
-            });
-        }
-
-        public void InsertEmailLogAsync(string filePath, string fileName, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.InsertEmailLogWork(filePath, fileName, userState);
-            });
-        }
-
-        public void dosEmailLogRegAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.dosEmailLogRegWork(vmodSMSDetailReportparam, userState);
-            });
-        }
-
-        public void getPledgeCodeAsync(object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getPledgeCodeWork(userState);
-            });
-        }
-
-        public void getomnyfileexpAsync(System.DateTime tdTransactionDate, System.DateTime tdFinancialDate, string tcSegmenttype, string tcFileName, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getomnyfileexpWork(tdTransactionDate, tdFinancialDate, tcSegmenttype, tcFileName, userState);
-            });
-        }
-
-        public void getInspBookofAccountsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string PreFinancialYear, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getInspBookofAccountsWork(tdStartDate, tdEndDate, PreFinancialYear, userState);
-            });
-        }
-
-        /// <summary>
-        /// The list is captured by reference; adding to or removing from it while the export runs
-        /// races with the work.
-        /// </summary>
-        public void ExportInspBookofAccountsAsync(System.Collections.Generic.List<Model.InspBookofAcctsSC> _listBookAc, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.ExportInspBookofAccountsWork(_listBookAc, userState);
-            });
-        }
-
         public void GetRMClientDetailsAsync(string tcStatus, string fileName, object userState = null) {
             System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
             taskFactory.StartNew(delegate() {
@@ -270,7 +122,7 @@ namespace FenraTo.MISReportProxy {
         /// and the completion event therefore run on the thread that owns Application.Current, and
         /// Application.Current must be non-null when this is called.
         /// </summary>
-        public void getSettlementDetailsAsync(string tcDateCategory, DateTime tdTransactionDate, string tcSegment, object userState)
+        public void getSettlementDetailsAsync(string tcDateCategory, DateTime tdTransactionDate, string tcSegment, object userState = null)
         {
             // The work runs inside this dispatcher item, not on a pool thread. Callers that expect
             // it to be on a background task, as with the TaskFactory-based methods above, get the
@@ -367,7 +219,7 @@ namespace FenraTo.MISReportProxy {
         /// Takes no query arguments; only userState is passed through to the completion event. The
         /// lookup and the event both run on the dispatcher thread.
         /// </summary>
-        public void getClientLedgerAndStockClearanceDetailsAsync(object userState)
+        public void getClientLedgerAndStockClearanceDetailsAsync(object userState = null)
         {
             // The queued item runs the ledger and stock clearance lookup on the dispatcher thread.
             Application.Current.Dispatcher.BeginInvoke(new Action(delegate()
@@ -410,7 +262,7 @@ namespace FenraTo.MISReportProxy {
         /// callees exactly. Several flags are short rather than int and must keep those types to
         /// bind.
         /// </summary>
-        public void fundsecflushoutAsync(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, DateTime tdMarketdate, DateTime tdPoadate, DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, int tnChargeInterest, int tnCreditInterest, DateTime tdIntstartdate, DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double interestAbove, int tnIgnoreHaircut, int tnClearstocks, int Collateraladd, double tnStocktimes, int tnEntirebank, string tcBankcode, short tnIgnorespanmaster, short tnIgnoreInstitution, int tnIngoreInactiveClient, short tnConsideralldone, int tnProcessall, int tnIncludeTurnover, DateTime tdIlliquiddate, int tnIgnoresebimtfclient, int tnTotaldays, int tnIgnoreProaccounts, int tnIgnoreSebimtfproduct, int tnPledgeignore, DateTime tdPledgedate, int tnExcludeFutureoffmarket, int tnIgnoreAdhoc, double tnMaximumretentionamount, int tnIgnorecusaaccount, int tnZeroAccount, DateTime tdSettlementdate, int tnOnlycreditaccount, double tnAdditionalpercentage, DateTime tdPayindate, object userState)
+        public void fundsecflushoutAsync(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, DateTime tdMarketdate, DateTime tdPoadate, DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, int tnChargeInterest, int tnCreditInterest, DateTime tdIntstartdate, DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double interestAbove, int tnIgnoreHaircut, int tnClearstocks, int Collateraladd, double tnStocktimes, int tnEntirebank, string tcBankcode, short tnIgnorespanmaster, short tnIgnoreInstitution, int tnIngoreInactiveClient, short tnConsideralldone, int tnProcessall, int tnIncludeTurnover, DateTime tdIlliquiddate, int tnIgnoresebimtfclient, int tnTotaldays, int tnIgnoreProaccounts, int tnIgnoreSebimtfproduct, int tnPledgeignore, DateTime tdPledgedate, int tnExcludeFutureoffmarket, int tnIgnoreAdhoc, double tnMaximumretentionamount, int tnIgnorecusaaccount, int tnZeroAccount, DateTime tdSettlementdate, int tnOnlycreditaccount, double tnAdditionalpercentage, DateTime tdPayindate, object userState = null)
         {
             // The whole flush-out runs inside this dispatcher item on the thread that owns
             // Application.Current.
@@ -453,7 +305,7 @@ namespace FenraTo.MISReportProxy {
         /// differently, for example tdPayindate comes after tnConsideralldone, so it cannot be
         /// forwarded by copying the flush-out call.
         /// </summary>
-        public void fundsecannexureAsync(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, DateTime tdMarketdate, DateTime tdPoadate, DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, int tnChargeInterest, int tnCreditInterest, DateTime tdIntstartdate, DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double interestAbove, int tnIgnoreHaircut, short tnConsideralldone, DateTime tdPayindate, int tnApplyhaircuttorelstock, int tnBatchnumber, DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, int tnIgnoreAdhoc, DateTime tdSettlementdate, int tnIgnorespanmaster, object userState)
+        public void fundsecannexureAsync(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, DateTime tdMarketdate, DateTime tdPoadate, DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, int tnChargeInterest, int tnCreditInterest, DateTime tdIntstartdate, DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double interestAbove, int tnIgnoreHaircut, short tnConsideralldone, DateTime tdPayindate, int tnApplyhaircuttorelstock, int tnBatchnumber, DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, int tnIgnoreAdhoc, DateTime tdSettlementdate, int tnIgnorespanmaster, object userState = null)
         {
             // Work and completion both run on the dispatcher thread, as in the flush-out.
             Application.Current.Dispatcher.BeginInvoke(new Action(delegate()

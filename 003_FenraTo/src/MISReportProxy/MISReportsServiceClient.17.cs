@@ -25,7 +25,7 @@ namespace FenraTo.MISReportProxy {
         /// call. Either way, clifundsecflushoutCompleted is raised on the UI dispatcher. On failure
         /// the event still fires, with a null result and the caught exception.
         /// </summary>
-        public void clifundsecflushoutAsync(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, System.DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, System.DateTime tdMarketdate, System.DateTime tdPoadate, System.DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, string tcFinancialyear, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, string tcClientcode, string tcBranchcode, int tnIgnoreHaircut, System.DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, System.DateTime tdPayindate, object userState) {
+        public void clifundsecflushoutAsync(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, System.DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, System.DateTime tdMarketdate, System.DateTime tdPoadate, System.DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, string tcFinancialyear, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, string tcClientcode, string tcBranchcode, int tnIgnoreHaircut, System.DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, System.DateTime tdPayindate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         // Any failure from either path is captured here rather than thrown,
                         // because an exception left inside the task would never reach the caller;
@@ -77,7 +77,7 @@ namespace FenraTo.MISReportProxy {
         /// reports the batch number the export assigned. The completed event's result array holds
         /// the zip at index 0 and the batch number at index 1.
         /// </summary>
-        public void findemexportAsync(System.DateTime tdVoucherdate, System.DateTime tdStartdate, string lcFileName, string tcSeriescode, string tcSeriestag, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcCashbankcode, string tcExchangecode, int tnCqddno, System.DateTime tdTodaydate, System.DateTime tdPoadate, System.DateTime tdMarketDate, string tcDatacriteria, int tnClearstocks, int tnCollateralAdd, int tnApplyHaircut, bool IsBradeLin, int tnLowestratefirst, int tnConsideralldone, int tnScripvarmargin, int tnRtgsgeneratechequeno, int tnIgnoreinactive, string tcCliTransferfile, System.DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, int tnPledgeignore, System.DateTime tdPledgedate, int tnExcludeFutureoffmarket, int tnUppersideqty, int tnTransfertodefault, int tnIgnorecusaaccount, System.DateTime tdPayindate, int tnUsecommonsequence, object userState) {
+        public void findemexportAsync(System.DateTime tdVoucherdate, System.DateTime tdStartdate, string lcFileName, string tcSeriescode, string tcSeriestag, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcCashbankcode, string tcExchangecode, int tnCqddno, System.DateTime tdTodaydate, System.DateTime tdPoadate, System.DateTime tdMarketDate, string tcDatacriteria, int tnClearstocks, int tnCollateralAdd, int tnApplyHaircut, bool IsBradeLin, int tnLowestratefirst, int tnConsideralldone, int tnScripvarmargin, int tnRtgsgeneratechequeno, int tnIgnoreinactive, string tcCliTransferfile, System.DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, int tnPledgeignore, System.DateTime tdPledgedate, int tnExcludeFutureoffmarket, int tnUppersideqty, int tnTransfertodefault, int tnIgnorecusaaccount, System.DateTime tdPayindate, int tnUsecommonsequence, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
@@ -124,7 +124,7 @@ namespace FenraTo.MISReportProxy {
         /// of file names. It reports the zip result and a batch number in the same two-slot layout
         /// as findemexportAsync.
         /// </summary>
-        public void BradeLinfindemexportAsync(string lcFileName, System.DateTime tdStartdate, string tcBenholdingxmlfile, string tcExchangecode, System.DateTime tdVoucherdate, System.DateTime tdTodaydate, System.DateTime tdPoadate, System.DateTime tdMarketdate, string tcDatacriteria, int tnClearstocks, int tnCollateraladd, int tnApplyhaircut, short tnConsideralldone, int tnScripvarmargin, System.Collections.Generic.List<string> fileName, System.DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, int tnPledgeignore, System.DateTime tdPledgedate, int tnExcludeFutureoffmarket, int tnIgnorecusaaccount, System.DateTime tdPayindate, object userState) {
+        public void BradeLinfindemexportAsync(string lcFileName, System.DateTime tdStartdate, string tcBenholdingxmlfile, string tcExchangecode, System.DateTime tdVoucherdate, System.DateTime tdTodaydate, System.DateTime tdPoadate, System.DateTime tdMarketdate, string tcDatacriteria, int tnClearstocks, int tnCollateraladd, int tnApplyhaircut, short tnConsideralldone, int tnScripvarmargin, System.Collections.Generic.List<string> fileName, System.DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, int tnPledgeignore, System.DateTime tdPledgedate, int tnExcludeFutureoffmarket, int tnIgnorecusaaccount, System.DateTime tdPayindate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
@@ -164,7 +164,7 @@ namespace FenraTo.MISReportProxy {
         /// Fetches the last cheque number and cash details for the given account, cash/bank code,
         /// series and voucher. The result reaches the handler as a list of strings.
         /// </summary>
-        public void lastchequenoAndShowCashAsync(string tcAccounttype, string tcCashbankcode, string tcSeriescode, int tnVoucherno, object userState) {
+        public void lastchequenoAndShowCashAsync(string tcAccounttype, string tcCashbankcode, string tcSeriescode, int tnVoucherno, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         // Stays null on failure, so handlers must check Error before reading the
@@ -205,7 +205,7 @@ namespace FenraTo.MISReportProxy {
         /// Looks up settlement master data for an exchange, book type, settlement number and
         /// transaction date. The result is delivered as a zip through getSettlementmasterCompleted.
         /// </summary>
-        public void getSettlementmasterAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, object userState) {
+        public void getSettlementmasterAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
@@ -240,7 +240,7 @@ namespace FenraTo.MISReportProxy {
         /// Generates letter output and also returns a mail body. The result array holds the zip at
         /// index 0 and the message body string at index 1.
         /// </summary>
-        public void getLetterThemeAsync(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, System.DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, System.DateTime tdMarketdate, System.DateTime tdPoadate, System.DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double interestAbove, int tnIgnoreHaircut, System.DateTime tdVoucherDate, short tnConsideralldone, int addCollateral, int benHolding, System.DateTime DematTranDate, int tnLowestratefirst, bool tlFinanceIncludemarginaccount, int tnApplyhaircuttorelstock, int tnPrintFinStat, int tnPrintDematStat, int tnBatchnumber, System.DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, int tnIncludepreviousyear, int tnIgnoreAdhoc, System.DateTime tdSettlementdate, int tnIgnorespanmaster, object userState) {
+        public void getLetterThemeAsync(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, System.DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, System.DateTime tdMarketdate, System.DateTime tdPoadate, System.DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double interestAbove, int tnIgnoreHaircut, System.DateTime tdVoucherDate, short tnConsideralldone, int addCollateral, int benHolding, System.DateTime DematTranDate, int tnLowestratefirst, bool tlFinanceIncludemarginaccount, int tnApplyhaircuttorelstock, int tnPrintFinStat, int tnPrintDematStat, int tnBatchnumber, System.DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, int tnIncludepreviousyear, int tnIgnoreAdhoc, System.DateTime tdSettlementdate, int tnIgnorespanmaster, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
@@ -280,7 +280,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// Fetches exchange details through BLLClientLedger locally or getExchangeDetails remotely.
         /// </summary>
-        public void getExchangeDetailsAsync(object userState) {
+        public void getExchangeDetailsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
@@ -315,7 +315,7 @@ namespace FenraTo.MISReportProxy {
         /// used by getExchangeDetailsAsync. The two local sources differ even though both return a
         /// zip.
         /// </summary>
-        public void getExchangeDetailsWithBookTypeAsync(object userState) {
+        public void getExchangeDetailsWithBookTypeAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
@@ -349,7 +349,7 @@ namespace FenraTo.MISReportProxy {
         /// Polls export progress. The result array holds the value returned by the call at index 0
         /// and the Total output at index 1. Both are 0 when the call fails.
         /// </summary>
-        public void FinDemExportProgressAsync(object userState) {
+        public void FinDemExportProgressAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         double Total = 0d;
@@ -388,7 +388,7 @@ namespace FenraTo.MISReportProxy {
         /// Loads a report layout by report code and name. Locally this maps to
         /// ExecuteGetLayoutLetter.
         /// </summary>
-        public void GetLayoutAsync(string reportCode, string reportName, object userState) {
+        public void GetLayoutAsync(string reportCode, string reportName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
@@ -421,7 +421,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// Loads a layout in stream form. Locally this maps to GetLayoutStreamLetter.
         /// </summary>
-        public void GetLayoutStreamAsync(string reportCode, string reportName, object userState) {
+        public void GetLayoutStreamAsync(string reportCode, string reportName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
@@ -456,7 +456,7 @@ namespace FenraTo.MISReportProxy {
         /// path is read on this machine; in the remote path, the path string is passed to the
         /// service as is.
         /// </summary>
-        public void SaveLayoutAsync(string path, object userState) {
+        public void SaveLayoutAsync(string path, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         string mResult = null;
@@ -492,7 +492,7 @@ namespace FenraTo.MISReportProxy {
         /// Updates a layout from the given path. The path is handled the same way as in
         /// SaveLayoutAsync.
         /// </summary>
-        public void UpdateLayoutAsync(string path, object userState) {
+        public void UpdateLayoutAsync(string path, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         string mResult = null;
@@ -526,7 +526,7 @@ namespace FenraTo.MISReportProxy {
         /// Deletes the given layout. The same object goes to either path; in the remote path it is
         /// serialized, so changes made on the far side do not come back to it.
         /// </summary>
-        public void DeleteLayoutAsync(Model.LetterLayout layout, object userState) {
+        public void DeleteLayoutAsync(Model.LetterLayout layout, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         string mResult = null;
@@ -560,7 +560,7 @@ namespace FenraTo.MISReportProxy {
         /// Stores a mail body for a report code and returns a string result through
         /// SaveMailBodyCompleted. The result is null when the call fails.
         /// </summary>
-        public void SaveMailBodyAsync(string MailBody, string reportCode, object userState) {
+        public void SaveMailBodyAsync(string MailBody, string reportCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                         System.Exception _Exception = null;
                         string mResult = null;

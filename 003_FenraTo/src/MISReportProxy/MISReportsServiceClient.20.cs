@@ -2,38 +2,9 @@
 
 namespace FenraTo.MISReportProxy {
     public partial class MISReportsServiceClient : System.ServiceModel.ClientBase<MISReportsService>, MISReportsService {
-        public event System.EventHandler<SetClientRiskTemplateCompletedEventArgs> SetClientRiskTemplateCompleted;
-
-        public event System.EventHandler<GetTemplateCodeCompletedEventArgs> GetTemplateCodeCompleted;
-
-        public event System.EventHandler<GetRiskTemplateDetailsCompletedEventArgs> GetRiskTemplateDetailsCompleted;
-
-        public event System.EventHandler<SetClientRiskDetailsCompletedEventArgs> SetClientRiskDetailsCompleted;
-
-        public event System.EventHandler<GetClientRiskDetailsCompletedEventArgs> GetClientRiskDetailsCompleted;
-
-        public event System.EventHandler<GetClientRiskDetailsBrowseCompletedEventArgs> GetClientRiskDetailsBrowseCompleted;
-
-        public event System.EventHandler<billplusfinanceCompletedEventArgs> billplusfinanceCompleted;
-
-        public event System.EventHandler<GetStatusAndExchangeCompletedEventArgs> GetStatusAndExchangeCompleted;
-
-        public event System.EventHandler<OrdAssistChrgDetailsCompletedEventArgs> OrdAssistChrgDetailsCompleted;
-
-        public event System.EventHandler<getOrderAssistchargesCompletedEventArgs> getOrderAssistchargesCompleted;
-
-        public event System.EventHandler<getCrossMonthDetailsCompletedEventArgs> getCrossMonthDetailsCompleted;
-
-        public event System.EventHandler<getCrossmonthCompletedEventArgs> getCrossmonthCompleted;
-
-        public event System.EventHandler<getExtraLeviesCompletedEventArgs> getExtraLeviesCompleted;
-
-        public event System.EventHandler<getExtraLeviesDosFileCompletedEventArgs> getExtraLeviesDosFileCompleted;
-
-        public event System.EventHandler<getCrossMonthDosFileCompletedEventArgs> getCrossMonthDosFileCompleted;
 
         /// <remarks/>
-        public void SetClientRiskTemplateAsync(int RiskTemplateID, string Risktemplatecode, string RiskTemplateDetails, string squareofftime, string UserAction, object userState) {
+        public void SetClientRiskTemplateAsync(int RiskTemplateID, string Risktemplatecode, string RiskTemplateDetails, string squareofftime, string UserAction, object userState = null) {
             // The work runs on a thread-pool thread so the caller, normally the WPF UI thread, is
             // not blocked by the database or network round trip. The method returns at once, and
             // the result arrives only through SetClientRiskTemplateCompleted.
@@ -74,7 +45,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void GetTemplateCodeAsync(object userState) {
+        public void GetTemplateCodeAsync(object userState = null) {
             // Same pattern as above: background work with the outcome posted to the UI thread
             // through GetTemplateCodeCompleted.
             System.Threading.ThreadPool.QueueUserWorkItem((object o) => {
@@ -111,7 +82,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void GetRiskTemplateDetailsAsync(object userState) {
+        public void GetRiskTemplateDetailsAsync(object userState = null) {
             // Loads risk template details on a pool thread and reports them through
             // GetRiskTemplateDetailsCompleted on the UI thread. It takes no inputs besides
             // userState.
@@ -141,7 +112,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void SetClientRiskDetailsAsync(string ClientCode, string Risktemplatecode, string RiskTemplateDetails, string squareofftime, string UserAction, string tcBranchfilter, string tcFamilyfilter, string tcRegionfilter, string tcZonalfilter, string tcDealerfilter, string tcSubfamilyfilter, string tcIntroducerfilter, string tcRelatioshipfilter, string tcTeamleaderfilter, string SaveFlag, int tnIgnoreswprovider, string filename, object userState) {
+        public void SetClientRiskDetailsAsync(string ClientCode, string Risktemplatecode, string RiskTemplateDetails, string squareofftime, string UserAction, string tcBranchfilter, string tcFamilyfilter, string tcRegionfilter, string tcZonalfilter, string tcDealerfilter, string tcSubfamilyfilter, string tcIntroducerfilter, string tcRelatioshipfilter, string tcTeamleaderfilter, string SaveFlag, int tnIgnoreswprovider, string filename, object userState = null) {
             // Saves a client's risk settings together with the full set of hierarchy filters. The
             // seventeen values are forwarded in the same order to either the local or the remote
             // call, so adding or moving a parameter means changing both calls and the service
@@ -175,7 +146,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void GetClientRiskDetailsAsync(System.Nullable<int> RecordNum, bool AllRecords, bool RecAddClient, object userState) {
+        public void GetClientRiskDetailsAsync(System.Nullable<int> RecordNum, bool AllRecords, bool RecAddClient, object userState = null) {
             // RecordNum is nullable and passed through unchanged. AllRecords and RecAddClient are
             // forwarded as flags, and how they combine is decided by the callee, not here.
             System.Threading.ThreadPool.QueueUserWorkItem((object o) => {
@@ -212,7 +183,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void GetClientRiskDetailsBrowseAsync(object userState) {
+        public void GetClientRiskDetailsBrowseAsync(object userState = null) {
             // Browse listing of client risk details, reported through
             // GetClientRiskDetailsBrowseCompleted.
             System.Threading.ThreadPool.QueueUserWorkItem((object o) => {
@@ -241,7 +212,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void billplusfinanceAsync(System.DateTime dtStartDate, System.DateTime dtEndDate, object userState) {
+        public void billplusfinanceAsync(System.DateTime dtStartDate, System.DateTime dtEndDate, object userState = null) {
             // Bill-versus-finance check over a date range. The two dates are forwarded unchanged,
             // and no ordering or range check happens here.
             System.Threading.ThreadPool.QueueUserWorkItem((object o) => {
@@ -270,7 +241,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void GetStatusAndExchangeAsync(string OptionName, object userState) {
+        public void GetStatusAndExchangeAsync(string OptionName, object userState = null) {
             // OptionName is passed straight through to the cash segment logic or the service. The
             // caller is responsible for supplying a value the callee accepts.
             System.Threading.ThreadPool.QueueUserWorkItem((object o) => {
@@ -299,7 +270,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void OrdAssistChrgDetailsAsync(object userState) {
+        public void OrdAssistChrgDetailsAsync(object userState = null) {
             // Order-assist charge setup details, with no filter inputs.
             System.Threading.ThreadPool.QueueUserWorkItem((object o) => {
                 MISReportsServiceClient mISReportsServiceClient;
@@ -327,7 +298,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getOrderAssistchargesAsync(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice, object userState) {
+        public void getOrderAssistchargesAsync(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice, object userState = null) {
             // Order-assist charges for a firm, branch and product filter over a date span.
             // tnInclstkprice is forwarded as an integer flag exactly as given.
             System.Threading.ThreadPool.QueueUserWorkItem((object o) => {
@@ -356,7 +327,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getCrossMonthDetailsAsync(string _OptionType, object userState) {
+        public void getCrossMonthDetailsAsync(string _OptionType, object userState = null) {
             // Cross-month option details. Besides the data, the callee reports lnAllowOtherIncome,
             // which is surfaced as the second result.
             System.Threading.ThreadPool.QueueUserWorkItem((object o) => {
@@ -391,7 +362,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getCrossmonthAsync(int tnEntireDate, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, int tnPreviousyear, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirmFilter, string tcProductFilter, int tnInclstkprice, string tcSorting, string OptType, object userState) {
+        public void getCrossmonthAsync(int tnEntireDate, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, int tnPreviousyear, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirmFilter, string tcProductFilter, int tnInclstkprice, string tcSorting, string OptType, object userState = null) {
             // Runs the cross-month report with its full filter set. The thirty-one arguments go to
             // both paths in identical order, and many neighbouring ints and strings share a type,
             // so ordering is only checked by eye.
@@ -486,7 +457,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getCrossMonthDosFileAsync(int tnEntireDate, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, int tnPreviousyear, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirmFilter, string tcProductFilter, int tnInclstkprice, string p_XmlFileName, string ctxtFileName, int tnCopies, int lnOption, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, string lcClientCode, string lcClientName, string OptionType, string tnReportOutput, object userState) {
+        public void getCrossMonthDosFileAsync(int tnEntireDate, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, int tnPreviousyear, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirmFilter, string tcProductFilter, int tnInclstkprice, string p_XmlFileName, string ctxtFileName, int tnCopies, int lnOption, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, string lcClientCode, string lcClientName, string OptionType, string tnReportOutput, object userState = null) {
             // Cross-month report written as a file. It combines the cross-month filters with
             // output settings such as p_XmlFileName, ctxtFileName and tnCopies, and reports
             // through getCrossMonthDosFileCompleted.

@@ -42,55 +42,7 @@ namespace FenraTo.MISReportProxy {
         private System.Threading.SendOrPostCallback SoftwareTypeLoadOperationCompleted;
 
         /// <remarks/>
-        public event System.EventHandler<getAdvanceSelectionCompletedEventArgs> getAdvanceSelectionCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<GetTurnoverCompletedEventArgs> GetTurnoverCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<getTurnOverDosFileCompletedEventArgs> getTurnOverDosFileCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<DosDelBrokChkFileCreationCompletedEventArgs> DosDelBrokChkFileCreationCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<getDeliverybrokeragecheckCompletedEventArgs> getDeliverybrokeragecheckCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<getDupIDMasterCompletedEventArgs> getDupIDMasterCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<getDuplicateIDDosFileCompletedEventArgs> getDuplicateIDDosFileCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<getDuplicateIDCompletedEventArgs> getDuplicateIDCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<getusedunusedchequedetailsCompletedEventArgs> getusedunusedchequedetailsCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<getusedunusedDosFileCompletedEventArgs> getusedunusedDosFileCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<SpaninterestcalculationCSVCompletedEventArgs> SpaninterestcalculationCSVCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<getMasterDetailsCompletedEventArgs> getMasterDetailsCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<getDebtCredtAnalysisCompletedEventArgs> getDebtCredtAnalysisCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<DebtCrdtSaveCompletedEventArgs> DebtCrdtSaveCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<DownloadPDFCompletedEventArgs> DownloadPDFCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<SoftwareTypeLoadCompletedEventArgs> SoftwareTypeLoadCompleted;
-
-        /// <remarks/>
-        public void getAdvanceSelectionAsync(object userState) {
+        public void getAdvanceSelectionAsync(object userState = null) {
             if ((this.getAdvanceSelectionOperationCompleted == null)) {
                 this.getAdvanceSelectionOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetAdvanceSelectionOperationCompleted);
             }
@@ -120,7 +72,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void GetTurnoverAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, string tcFirmFilter, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchFilter, string tcDbfalias, string tcTransactiontype, string OptType, string tcSorting, string tcProductFilter, int tnEntireProduct, int tnIncludeotherincome, int tnTopXnumber, int tnMethodtype, string tcClientCode, object userState) {
+        public void GetTurnoverAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, string tcFirmFilter, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchFilter, string tcDbfalias, string tcTransactiontype, string OptType, string tcSorting, string tcProductFilter, int tnEntireProduct, int tnIncludeotherincome, int tnTopXnumber, int tnMethodtype, string tcClientCode, object userState = null) {
             if ((this.GetTurnoverOperationCompleted == null)) {
                 this.GetTurnoverOperationCompleted = new System.Threading.SendOrPostCallback(this.OnGetTurnoverOperationCompleted);
             }
@@ -149,7 +101,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getTurnOverDosFileAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, string p_XmlFileName, string ctxtFileName, int tnCopies, int lnOption, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, string tcFirmFilter, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchFilter, string OptType, string tnReportOutput, string tcProductFilter, int tnEntireProduct, int tnIncludeotherincome, int tnTopXnumber, int tnMethodtype, object userState) {
+        public void getTurnOverDosFileAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, string p_XmlFileName, string ctxtFileName, int tnCopies, int lnOption, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, string tcFirmFilter, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchFilter, string OptType, string tnReportOutput, string tcProductFilter, int tnEntireProduct, int tnIncludeotherincome, int tnTopXnumber, int tnMethodtype, object userState = null) {
             if ((this.getTurnOverDosFileOperationCompleted == null)) {
                 this.getTurnOverDosFileOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetTurnOverDosFileOperationCompleted);
             }
@@ -177,7 +129,7 @@ namespace FenraTo.MISReportProxy {
             });
         }
         
-        public void DosDelBrokChkFileCreationAsync(string cZipFileName, string calledFor, int tnCopies, string CompName, string tcOutputFilename, DateTime tcTransactionDate, object userState) {
+        public void DosDelBrokChkFileCreationAsync(string cZipFileName, string calledFor, int tnCopies, string CompName, string tcOutputFilename, DateTime tcTransactionDate, object userState = null) {
             if ((this.DosDelBrokChkFileCreationOperationCompleted == null)) {
                 this.DosDelBrokChkFileCreationOperationCompleted = new System.Threading.SendOrPostCallback(this.OnDosDelBrokChkFileCreationOperationCompleted);
             }
@@ -206,7 +158,7 @@ namespace FenraTo.MISReportProxy {
         }
         
         /// <remarks/>
-        public void getDeliverybrokeragecheckAsync(string tcSettlementfilter, object userState) {
+        public void getDeliverybrokeragecheckAsync(string tcSettlementfilter, object userState = null) {
             if ((this.getDeliverybrokeragecheckOperationCompleted == null)) {
                 this.getDeliverybrokeragecheckOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetDeliverybrokeragecheckOperationCompleted);
             }
@@ -235,7 +187,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getDupIDMasterAsync(string lcOption, object userState) {
+        public void getDupIDMasterAsync(string lcOption, object userState = null) {
             if ((this.getDupIDMasterOperationCompleted == null)) {
                 this.getDupIDMasterOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetDupIDMasterOperationCompleted);
             }
@@ -264,7 +216,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getDuplicateIDDosFileAsync(int tnAngleselection, int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string p_xmlfile, string lctxtfilename, int tncopies, string tcBackend, string lctelnofen, string p_OutputType, object userState) {
+        public void getDuplicateIDDosFileAsync(int tnAngleselection, int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string p_xmlfile, string lctxtfilename, int tncopies, string tcBackend, string lctelnofen, string p_OutputType, object userState = null) {
             if ((this.getDuplicateIDDosFileOperationCompleted == null)) {
                 this.getDuplicateIDDosFileOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetDuplicateIDDosFileOperationCompleted);
             }
@@ -293,7 +245,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getDuplicateIDAsync(int tnAngleselection, int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, string p_OutputType, object userState) {
+        public void getDuplicateIDAsync(int tnAngleselection, int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, string p_OutputType, object userState = null) {
             if ((this.getDuplicateIDOperationCompleted == null)) {
                 this.getDuplicateIDOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetDuplicateIDOperationCompleted);
             }
@@ -322,7 +274,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getusedunusedchequedetailsAsync(object userState) {
+        public void getusedunusedchequedetailsAsync(object userState = null) {
             if ((this.getusedunusedchequedetailsOperationCompleted == null)) {
                 this.getusedunusedchequedetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetusedunusedchequedetailsOperationCompleted);
             }
@@ -351,7 +303,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getusedunusedDosFileAsync(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, object userState) {
+        public void getusedunusedDosFileAsync(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, object userState = null) {
             if ((this.getusedunusedDosFileOperationCompleted == null)) {
                 this.getusedunusedDosFileOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetusedunusedDosFileOperationCompleted);
             }
@@ -380,7 +332,7 @@ namespace FenraTo.MISReportProxy {
         }
         
         /// <remarks/>
-        public void SpaninterestcalculationCSVAsync(string CsvFileName, object userState) {
+        public void SpaninterestcalculationCSVAsync(string CsvFileName, object userState = null) {
             if ((this.SpaninterestcalculationCSVOperationCompleted == null)) {
                 this.SpaninterestcalculationCSVOperationCompleted = new System.Threading.SendOrPostCallback(this.OnSpaninterestcalculationCSVOperationCompleted);
             }
@@ -409,7 +361,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getMasterDetailsAsync(string Option, object userState) {
+        public void getMasterDetailsAsync(string Option, object userState = null) {
             if ((this.getMasterDetailsOperationCompleted == null)) {
                 this.getMasterDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetMasterDetailsOperationCompleted);
             }
@@ -438,7 +390,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void getDebtCredtAnalysisAsync(int tnDatasessionid, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, string tcDbfalias, int tnAngleselection, double tnAmount, string tcBackend, int tnIgnorefirmnumber, string tcMainstring, string tcSubstring, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnTotaldays7, int tnTotaldays8, int tnTotaldays9, int tnTotaldays10, int tnTotaldays11, int tnTotaldays12, System.DateTime tdMarketDate, System.DateTime tdPoadate, int tnAgeingasperLD, string tcFirmfilter, string tcActiveClients, string p_Error, string tcColumnHeader, int tnIncludepreviousyear, object userState) {
+        public void getDebtCredtAnalysisAsync(int tnDatasessionid, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, string tcDbfalias, int tnAngleselection, double tnAmount, string tcBackend, int tnIgnorefirmnumber, string tcMainstring, string tcSubstring, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnTotaldays7, int tnTotaldays8, int tnTotaldays9, int tnTotaldays10, int tnTotaldays11, int tnTotaldays12, System.DateTime tdMarketDate, System.DateTime tdPoadate, int tnAgeingasperLD, string tcFirmfilter, string tcActiveClients, string p_Error, string tcColumnHeader, int tnIncludepreviousyear, object userState = null) {
             if ((this.getDebtCredtAnalysisOperationCompleted == null)) {
                 this.getDebtCredtAnalysisOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetDebtCredtAnalysisOperationCompleted);
             }
@@ -470,7 +422,7 @@ namespace FenraTo.MISReportProxy {
         }
         
         /// <remarks/>
-        public void DebtCrdtSaveAsync(string p_Str, string p_Error, object userState) {
+        public void DebtCrdtSaveAsync(string p_Str, string p_Error, object userState = null) {
             if ((this.DebtCrdtSaveOperationCompleted == null)) {
                 this.DebtCrdtSaveOperationCompleted = new System.Threading.SendOrPostCallback(this.OnDebtCrdtSaveOperationCompleted);
             }
@@ -499,7 +451,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void DownloadPDFAsync(string DocUrl, long Offset, int BufferSize, object userState) {
+        public void DownloadPDFAsync(string DocUrl, long Offset, int BufferSize, object userState = null) {
             if ((this.DownloadPDFOperationCompleted == null)) {
                 this.DownloadPDFOperationCompleted = new System.Threading.SendOrPostCallback(this.OnDownloadPDFOperationCompleted);
             }
@@ -527,7 +479,7 @@ namespace FenraTo.MISReportProxy {
         }
 
         /// <remarks/>
-        public void SoftwareTypeLoadAsync(object userState) {
+        public void SoftwareTypeLoadAsync(object userState = null) {
             if ((this.SoftwareTypeLoadOperationCompleted == null)) {
                 this.SoftwareTypeLoadOperationCompleted = new System.Threading.SendOrPostCallback(this.OnSoftwareTypeLoadOperationCompleted);
             }

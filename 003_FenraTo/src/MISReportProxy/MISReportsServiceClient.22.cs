@@ -56,7 +56,7 @@ namespace FenraTo.MISReportProxy {
         /// getDailyHitDataCompleted is raised on the UI thread with the result or the caught
         /// exception.
         /// </summary>
-        public virtual void getDailyHitDataAsync(Model.modDailyHitParam DailyHitParam, object userState) {
+        public virtual void getDailyHitDataAsync(Model.modDailyHitParam DailyHitParam, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -80,13 +80,12 @@ namespace FenraTo.MISReportProxy {
             });
         }
         public event System.EventHandler<MenuOperatorLoadedEventCompletedEventArgs> MenuOperatorLoadedCompleted;
-        public event System.EventHandler<getDailyHitDataCompletedEventArgs> getDailyHitDataCompleted;
 
         /// <summary>
         /// Takes no query arguments. Only userState travels through to
         /// getExchCompInitialDetailsCompleted.
         /// </summary>
-        public virtual void getExchCompInitialDetailsAsync(object userState) {
+        public virtual void getExchCompInitialDetailsAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -114,7 +113,7 @@ namespace FenraTo.MISReportProxy {
         /// Runs the exchange comparison for ExchOurComparParam with the same local or remote switch
         /// and UI-thread completion.
         /// </summary>
-        public virtual void getExchourCompareAsync(Model.ExchOurComparisionParam ExchOurComparParam, object userState) {
+        public virtual void getExchourCompareAsync(Model.ExchOurComparisionParam ExchOurComparParam, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -137,14 +136,12 @@ namespace FenraTo.MISReportProxy {
                 })));
             });
         }
-        public event System.EventHandler<getExchCompInitialDetailsCompletedEventArgs> getExchCompInitialDetailsCompleted;
-        public event System.EventHandler<getExchourCompareCompletedEventArgs> getExchourCompareCompleted;
 
         /// <summary>
         /// The profit-and-loss arguments are passed through unchanged and in the same order to both
         /// the local and remote paths. Adding a parameter means updating both calls.
         /// </summary>
-        public virtual void getActualProfitLossAsync(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmfilter, System.DateTime tdMarketdate, object userState) {
+        public virtual void getActualProfitLossAsync(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmfilter, System.DateTime tdMarketdate, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -172,7 +169,7 @@ namespace FenraTo.MISReportProxy {
         /// Variant of getActualProfitLossAsync that also takes output settings (file type, copies,
         /// file name, report output). It reports an extra output-type string with the zip result.
         /// </summary>
-        public virtual void getDosActualProfitLossAsync(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, System.DateTime tdMarketdate, object userState) {
+        public virtual void getDosActualProfitLossAsync(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, System.DateTime tdMarketdate, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -206,14 +203,12 @@ namespace FenraTo.MISReportProxy {
                 })));
             });
         }
-        public event System.EventHandler<getActualProfitLossCompletedEventArgs> getActualProfitLossCompleted;
-        public event System.EventHandler<getDosActualProfitLossCompletedEventArgs> getDosActualProfitLossCompleted;
 
         /// <summary>
         /// Reports two zipped results, the general audit details and the UCC details, through
         /// getAuditAcGeneralDtlsCompleted.
         /// </summary>
-        public virtual void getAuditAcGeneralDtlsAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, bool llCSVFile, object userState) {
+        public virtual void getAuditAcGeneralDtlsAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, bool llCSVFile, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -249,7 +244,7 @@ namespace FenraTo.MISReportProxy {
         /// Takes no query arguments. The audit master details arrive in
         /// getAuditMasterDtlsCompleted.
         /// </summary>
-        public virtual void getAuditMasterDtlsAsync(object userState) {
+        public virtual void getAuditMasterDtlsAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -272,14 +267,12 @@ namespace FenraTo.MISReportProxy {
                 })));
             });
         }
-        public event System.EventHandler<getAuditAcGeneralDtlsCompletedEventArgs> getAuditAcGeneralDtlsCompleted;
-        public event System.EventHandler<getAuditMasterDtlsCompletedEventArgs> getAuditMasterDtlsCompleted;
 
         /// <summary>
         /// Buy/sell query over a date range with a ledger date and an option string, completed
         /// through getBuySellCompleted.
         /// </summary>
-        public virtual void getBuySellAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdLedgerdate, string Option, object userState) {
+        public virtual void getBuySellAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdLedgerdate, string Option, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -306,7 +299,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// Takes no query arguments. The result is raised through getNetIncomeDetailsCompleted.
         /// </summary>
-        public virtual void getNetIncomeDetailsAsync(object userState) {
+        public virtual void getNetIncomeDetailsAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -333,7 +326,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// Branch income query. All ten arguments go unchanged and in the same order to both paths.
         /// </summary>
-        public virtual void getBranchIncomeAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcFirmfilter, object userState) {
+        public virtual void getBranchIncomeAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcFirmfilter, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -356,14 +349,11 @@ namespace FenraTo.MISReportProxy {
                 })));
             });
         }
-        public event System.EventHandler<getBuySellCompletedEventArgs> getBuySellCompleted;
-        public event System.EventHandler<getNetIncomeDetailsCompletedEventArgs> getNetIncomeDetailsCompleted;
-        public event System.EventHandler<getBranchIncomeCompletedEventArgs> getBranchIncomeCompleted;
 
         /// <summary>
         /// Reads branch audit data. Its counterpart SaveAuditBranchAsync writes it back.
         /// </summary>
-        public virtual void getAuditBranchAsync(object userState) {
+        public virtual void getAuditBranchAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -390,7 +380,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// Unlike most calls here, this one completes with a bool rather than a zip file.
         /// </summary>
-        public virtual void SaveAuditBranchAsync(string tcBrMisMatchFile, object userState) {
+        public virtual void SaveAuditBranchAsync(string tcBrMisMatchFile, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -417,13 +407,11 @@ namespace FenraTo.MISReportProxy {
                 })));
             });
         }
-        public event System.EventHandler<getAuditBranchCompletedEventArgs> getAuditBranchCompleted;
-        public event System.EventHandler<SaveAuditBranchCompletedEventArgs> SaveAuditBranchCompleted;
 
         /// <summary>
         /// Lien fund transfer query, completed through getLienFundTrCompleted.
         /// </summary>
-        public virtual void getLienFundTrAsync(int lnEntireDate, System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, int MissingPan, int tnAcrosssegment, object userState) {
+        public virtual void getLienFundTrAsync(int lnEntireDate, System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, int MissingPan, int tnAcrosssegment, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -449,13 +437,12 @@ namespace FenraTo.MISReportProxy {
                 })));
             });
         }
-        public event System.EventHandler<getLienFundTrCompletedEventArgs> getLienFundTrCompleted;
 
         /// <summary>
         /// Percentage-of-exchange-turnover query over a date range, completed through
         /// getPercOfExchTurnCompleted.
         /// </summary>
-        public virtual void getPercOfExchTurnAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, object userState) {
+        public virtual void getPercOfExchTurnAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -478,13 +465,12 @@ namespace FenraTo.MISReportProxy {
                 })));
             });
         }
-        public event System.EventHandler<getPercOfExchTurnCompletedEventArgs> getPercOfExchTurnCompleted;
 
         /// <summary>
         /// Exchange lookup for a single transaction date, completed through
         /// getExchangeOfDateCompleted.
         /// </summary>
-        public virtual void getExchangeOfDateAsync(System.DateTime tdTransactiondate, object userState) {
+        public virtual void getExchangeOfDateAsync(System.DateTime tdTransactiondate, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -511,7 +497,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// Bulk deal details query. lnBulkPerc is passed through as a double to both paths.
         /// </summary>
-        public virtual void getBulkdealdetailsAsync(string lcCashSettleFilter, double lnBulkPerc, string lcMainString, string lcSubstring, object userState) {
+        public virtual void getBulkdealdetailsAsync(string lcCashSettleFilter, double lnBulkPerc, string lcMainString, string lcSubstring, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -539,7 +525,7 @@ namespace FenraTo.MISReportProxy {
         /// Export counterpart of getBulkdealdetailsAsync with an added transaction date. It
         /// completes with a string rather than a zip file.
         /// </summary>
-        public virtual void BulkExportAsync(string lcCashSettleFilter, double lnBulkPerc, string lcMainString, string lcSubstring, System.DateTime ldTranDate, object userState) {
+        public virtual void BulkExportAsync(string lcCashSettleFilter, double lnBulkPerc, string lcMainString, string lcSubstring, System.DateTime ldTranDate, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -564,14 +550,11 @@ namespace FenraTo.MISReportProxy {
                 })));
             });
         }
-        public event System.EventHandler<getExchangeOfDateCompletedEventArgs> getExchangeOfDateCompleted;
-        public event System.EventHandler<getBulkdealdetailsCompletedEventArgs> getBulkdealdetailsCompleted;
-        public event System.EventHandler<BulkExportCompletedEventArgs> BulkExportCompleted;
 
         /// <summary>
         /// Completes through CreateBulkZipCompleted with a string result.
         /// </summary>
-        public virtual void CreateBulkZipAsync(string FilePath, object userState) {
+        public virtual void CreateBulkZipAsync(string FilePath, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(_ => {
                 MISReportsServiceClient owner = this;
                 Exception error = null;
@@ -624,7 +607,6 @@ namespace FenraTo.MISReportProxy {
                 })));
             });
         }
-        public event System.EventHandler<CreateBulkZipCompletedEventArgs> CreateBulkZipCompleted;
         public event System.EventHandler<getOurGainCalcCompletedEventArgs> getOurGainCalcCompleted;
     }
 }

@@ -8,7 +8,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getThirdPartychequedetailsAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, int lnReversal, object userState) {
+        public void getThirdPartychequedetailsAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, int lnReversal, object userState = null) {
             // Each call runs on a new Task started at once, so the caller returns before any work
             // begins and several calls may run side by side; no Task object is handed back, so the
             // Completed event is the only way to learn the outcome.
@@ -64,7 +64,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getDormantaccountdetailsAsync(System.DateTime ldTranDate, int tnTotaldays, int tnIncludepreviousyear, string OptionType, bool tldormant, object userState) {
+        public void getDormantaccountdetailsAsync(System.DateTime ldTranDate, int tnTotaldays, int tnIncludepreviousyear, string OptionType, bool tldormant, object userState = null) {
             // Same background pattern as the cheque call, but this one also returns a file name
             // alongside the zip result.
             new System.Threading.Tasks.Task(delegate() {
@@ -112,7 +112,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getCriteriaDetailsAsync(object userState) {
+        public void getCriteriaDetailsAsync(object userState = null) {
             // Takes no filters; it fetches criteria used to fill the non-usage filter choices,
             // with the same threading and error handling as the other calls.
             new System.Threading.Tasks.Task(delegate() {
@@ -150,7 +150,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getClientLevelnonusageAsync(int lnEntireBranch, string lcBranchFilter, int lnEntireZone, string lcZoneFilter, int lnEntireRegion, string lcRegionFilter, object userState) {
+        public void getClientLevelnonusageAsync(int lnEntireBranch, string lcBranchFilter, int lnEntireZone, string lcZoneFilter, int lnEntireRegion, string lcRegionFilter, object userState = null) {
             // The Entire flags pair with the filter strings for branch, zone and region; both are
             // forwarded as given with no check here, so whichever filter applies is decided
             // further down.
@@ -187,7 +187,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void ClientpiecomparisionAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlypremium, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdStartSettledate, System.DateTime tdEndSettledate, string Option, int tnTopclients, string tcClientfile, object userState) {
+        public void ClientpiecomparisionAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlypremium, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdStartSettledate, System.DateTime tdEndSettledate, string Option, int tnTopclients, string tcClientfile, object userState = null) {
             // Takes two date ranges, trade dates and settlement dates, plus top-client count and
             // client file; all fourteen values are forwarded unchanged in the same order on both
             // paths, so adding a parameter means changing both calls together.
@@ -224,7 +224,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getAllCriDetailsAsync(object userState) {
+        public void getAllCriDetailsAsync(object userState = null) {
             // Criteria lookup for the comparison report; no inputs, same pattern.
             new System.Threading.Tasks.Task(delegate() {
                 Exception _Exception = null;
@@ -259,7 +259,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getProdForBookTypeAsync(object userState) {
+        public void getProdForBookTypeAsync(object userState = null) {
             // Product list for the book-type turnover report; no inputs.
             new System.Threading.Tasks.Task(delegate() {
                 Exception _Exception = null;
@@ -294,7 +294,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getExchForBooktypeAsync(object userState) {
+        public void getExchForBooktypeAsync(object userState = null) {
             // Exchange list for the book-type turnover report; no inputs.
             new System.Threading.Tasks.Task(delegate() {
                 Exception _Exception = null;
@@ -329,7 +329,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getBooktypeTurnAsync(string tcExchBooktypeFilter, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, string tcFirmfilter, int tnEntireproduct, int tnProductcode, int tnOptTurn, string tcMainstring, string tcSubstring, object userState) {
+        public void getBooktypeTurnAsync(string tcExchBooktypeFilter, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, string tcFirmfilter, int tnEntireproduct, int tnProductcode, int tnOptTurn, string tcMainstring, string tcSubstring, object userState = null) {
             // The exchange book-type filter is typically built from the lists returned by the two
             // lookups above; values pass through unchanged.
             new System.Threading.Tasks.Task(delegate() {
@@ -365,7 +365,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getBranchCodeDetailsAsync(object userState) {
+        public void getBranchCodeDetailsAsync(object userState = null) {
             // Branch list for the non-trading-days report; no inputs.
             new System.Threading.Tasks.Task(delegate() {
                 Exception _Exception = null;
@@ -400,7 +400,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void GetNonTradeDaysAsync(int lnEntiredate, System.DateTime ldStartdate, System.DateTime ldEnddate, int lnEntirebranch, string lcBranchcode, System.DateTime ldTodaydate, int tnAcrosssegment, object userState) {
+        public void GetNonTradeDaysAsync(int lnEntiredate, System.DateTime ldStartdate, System.DateTime ldEnddate, int lnEntirebranch, string lcBranchcode, System.DateTime ldTodaydate, int tnAcrosssegment, object userState = null) {
             // The today date is passed in by the caller rather than read here, so the client clock
             // decides it on both paths.
             new System.Threading.Tasks.Task(delegate() {
@@ -436,7 +436,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void GetClientOpeningDateAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string lcStatus, object userState) {
+        public void GetClientOpeningDateAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string lcStatus, object userState = null) {
             // Only the direct path passes an extra false to the business layer; the remote
             // contract takes three values, so that flag is set on the service side.
             new System.Threading.Tasks.Task(delegate() {
@@ -472,7 +472,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void GetFranchiseeTurnoverAsync(int lnEntiredate, System.DateTime ldStartdate, System.DateTime ldEnddate, string lcExchangefilter, int lnIncludePrevYear, object userState) {
+        public void GetFranchiseeTurnoverAsync(int lnEntiredate, System.DateTime ldStartdate, System.DateTime ldEnddate, string lcExchangefilter, int lnIncludePrevYear, object userState = null) {
             // Handled by the same business class as the non-trading-days report even though the
             // data is turnover.
             new System.Threading.Tasks.Task(delegate() {
@@ -508,7 +508,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void GetNavDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, int tnOnlyTdaybalance, string OptionName, object userState) {
+        public void GetNavDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, int tnOnlyTdaybalance, string OptionName, object userState = null) {
             // The only-today-balance flag is an int passed through as given.
             new System.Threading.Tasks.Task(delegate() {
                 Exception _Exception = null;
@@ -543,7 +543,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void InsertNavDetailsAsync(System.Collections.Generic.List<Model.NAVRateUpdateSC> lstNav, object userState) {
+        public void InsertNavDetailsAsync(System.Collections.Generic.List<Model.NAVRateUpdateSC> lstNav, object userState = null) {
             // The only list input; the list reference is captured by the task, so changing it
             // after this call and before the task runs alters what is sent or saved.
             new System.Threading.Tasks.Task(delegate() {
@@ -581,7 +581,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void GetBusinessDetailsAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOrderamount, object userState) {
+        public void GetBusinessDetailsAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOrderamount, object userState = null) {
             // The order amount is a double forwarded as given; any threshold meaning is applied
             // below this layer.
             new System.Threading.Tasks.Task(delegate() {
@@ -617,7 +617,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void GetPldgeUnPledgeDetailsAsync(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate, object userState) {
+        public void GetPldgeUnPledgeDetailsAsync(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate, object userState = null) {
             // Twenty-two positional arguments with several dates and doubles next to each other; a
             // swap in the order compiles without error, so both calls must be kept in the same
             // order as this signature.
@@ -654,7 +654,7 @@ namespace FenraTo.MISReportProxy {
         /// <remarks/>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void SaveDataAsync(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, double tnBrFund, double tnStockValue, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate, object userState) {
+        public void SaveDataAsync(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, double tnBrFund, double tnStockValue, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate, object userState = null) {
             // Takes the same inputs as the pledge fetch plus branch fund and stock value after the
             // ledger balance limit; those two extra values shift every later position, so compare
             // against this signature when editing.

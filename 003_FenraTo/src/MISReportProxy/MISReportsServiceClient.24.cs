@@ -14,7 +14,7 @@ namespace FenraTo.MISReportProxy {
         /// through that event. The thread is a foreground thread, so it keeps the process running
         /// until the request finishes.
         /// </summary>
-        public void getClientDetailsAsync(System.DateTime FromDate, System.DateTime ToDate, string OptionName, object userState) {
+        public void getClientDetailsAsync(System.DateTime FromDate, System.DateTime ToDate, string OptionName, object userState = null) {
             // Each call creates its own thread rather than using the thread pool. Overlapping
             // calls therefore run in parallel, and their Completed events can arrive in any order.
             // Use userState to match a reply to its request.
@@ -66,7 +66,7 @@ namespace FenraTo.MISReportProxy {
         /// This requests the client brokerage audit report. The same param object is sent to the
         /// service or to the local brokerage audit business class.
         /// </summary>
-        public void getAuditClBrokAsync(Model.AuditClBrokerageparam param, object userState) {
+        public void getAuditClBrokAsync(Model.AuditClBrokerageparam param, object userState = null) {
             new System.Threading.Thread(delegate() {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -95,7 +95,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the user name result. It takes no input apart from userState.
         /// </summary>
-        public void getusernameAsync(object userState) {
+        public void getusernameAsync(object userState = null) {
             new System.Threading.Thread(delegate() {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -124,7 +124,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the transaction bill data check report for the given param.
         /// </summary>
-        public void getTransBillDataCheckDetailsAsync(Model.modTrnasBillDataCheckparam param, object userState) {
+        public void getTransBillDataCheckDetailsAsync(Model.modTrnasBillDataCheckparam param, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -153,7 +153,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the client brokerage slab detail report.
         /// </summary>
-        public void getclientbrokslabdtlAsync(Model.ClientBrokerageSlabDetailParamSC mClientBrokerageParam, object userState) {
+        public void getclientbrokslabdtlAsync(Model.ClientBrokerageSlabDetailParamSC mClientBrokerageParam, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -182,7 +182,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the off-line order entry audit.
         /// </summary>
-        public void getAuditOffOrderEntryAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, int tnIgnoreacctopname, object userState) {
+        public void getAuditOffOrderEntryAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -212,7 +212,7 @@ namespace FenraTo.MISReportProxy {
         /// This requests the client master audit for the date range and account filter. The
         /// arguments go to both paths in the same order.
         /// </summary>
-        public void getAuditClientMasterAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState) {
+        public void getAuditClientMasterAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -241,7 +241,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the audit client list for the given selection and filter.
         /// </summary>
-        public void getAuditClientDtlsAsync(int tnAngleselection, string tcFilter, object userState) {
+        public void getAuditClientDtlsAsync(int tnAngleselection, string tcFilter, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -270,7 +270,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the segment activation audit.
         /// </summary>
-        public void getAuditSegActiveDtlsAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState) {
+        public void getAuditSegActiveDtlsAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -299,7 +299,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the physical certificate audit.
         /// </summary>
-        public void getAuditPhyCertificateAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState) {
+        public void getAuditPhyCertificateAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -329,7 +329,7 @@ namespace FenraTo.MISReportProxy {
         /// This requests the firm behaviour audit. Unlike the other audits, it takes no ignore flag
         /// and no account-or-operator selector.
         /// </summary>
-        public void getAuditFirmBehaviourAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcAccountcode, object userState) {
+        public void getAuditFirmBehaviourAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcAccountcode, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -358,7 +358,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the front-end limit audit.
         /// </summary>
-        public void getAuditFrontEndLimitAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState) {
+        public void getAuditFrontEndLimitAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -389,7 +389,7 @@ namespace FenraTo.MISReportProxy {
         /// paths. Both paths must keep the same order, or values of the same type will silently
         /// swap.
         /// </summary>
-        public void getAuditJournalAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcOperatorCode, int tnVoucher, string tcVoucherFrom, string tcVoucherTo, int tnVoucherDate, int tnSortingFilter, string tcOperation, object userState) {
+        public void getAuditJournalAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcOperatorCode, int tnVoucher, string tcVoucherFrom, string tcVoucherTo, int tnVoucherDate, int tnSortingFilter, string tcOperation, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -418,7 +418,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the client DP accounts audit.
         /// </summary>
-        public void getAuditClientDpAccountsAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState) {
+        public void getAuditClientDpAccountsAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -449,7 +449,7 @@ namespace FenraTo.MISReportProxy {
         /// integers come in a different order than in the other audits. Both paths receive them in
         /// this order.
         /// </summary>
-        public void getAuditCashBankAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcAccountFilter, int tnIgnoreacctopname, int tnAcctorOperator, int tnVoucher, string tcVoucherFrom, string tcVoucherTo, string tcOperation, object userState) {
+        public void getAuditCashBankAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcAccountFilter, int tnIgnoreacctopname, int tnAcctorOperator, int tnVoucher, string tcVoucherFrom, string tcVoucherTo, string tcOperation, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -478,7 +478,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the anti-money-laundering report for a single transaction date.
         /// </summary>
-        public void getAntiMoneyLaunderingAsync(System.DateTime tdTransactionDate, object userState) {
+        public void getAntiMoneyLaunderingAsync(System.DateTime tdTransactionDate, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -507,7 +507,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// This requests the user modification audit for a date range only.
         /// </summary>
-        public void getAuditUserModificationAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, object userState) {
+        public void getAuditUserModificationAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -537,7 +537,7 @@ namespace FenraTo.MISReportProxy {
         /// This requests the user logon audit. The operator is passed as a string here, not as an
         /// integer.
         /// </summary>
-        public void getAuditUserLogonAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcOperator, object userState) {
+        public void getAuditUserLogonAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcOperator, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -568,7 +568,7 @@ namespace FenraTo.MISReportProxy {
         /// and settlement, after the account selector, and all of them go to both paths in the same
         /// order.
         /// </summary>
-        public void getAuditDematAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcAccountFilter, int tnIgnoreacctopname, int tnAcctorOperator, string tcExchangefilter, string tcBooktypefilter, string tcSettlementfilter, string tcOperation, object userState) {
+        public void getAuditDematAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcAccountFilter, int tnIgnoreacctopname, int tnAcctorOperator, string tcExchangefilter, string tcBooktypefilter, string tcSettlementfilter, string tcOperation, object userState = null) {
             new System.Threading.Thread(delegate() {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;

@@ -14,7 +14,7 @@ namespace FenraTo.MISReportProxy {
         /// business layer runs in this process with CurrentUserObj; otherwise a new service client
         /// is made for this call. The same pattern is repeated by every method below.
         /// </summary>
-        public void GetFilterDataAsync(int tnignoreswprov, object userState) {
+        public void GetFilterDataAsync(int tnignoreswprov, object userState = null) {
             // The thread is created without setting IsBackground, so it is a foreground thread. A
             // slow call keeps the process alive after the main window closes, until the call
             // returns or fails.
@@ -61,7 +61,7 @@ namespace FenraTo.MISReportProxy {
             }).Start();
             }
         
-        public void GetProbablespanDetailsAsync(System.DateTime tdStartdate, System.DateTime tdEndDate, object userState) {
+        public void GetProbablespanDetailsAsync(System.DateTime tdStartdate, System.DateTime tdEndDate, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -93,7 +93,7 @@ namespace FenraTo.MISReportProxy {
         /// Returns two values: the main result and a second file passed back through the output
         /// parameter. Both are delivered in one results array.
         /// </summary>
-        public void getAFLFileExportAsync(System.DateTime tdTransactionDate, System.DateTime tdFinancialDate, string tcSegmenttype, string tcFileName, object userState) {
+        public void getAFLFileExportAsync(System.DateTime tdTransactionDate, System.DateTime tdFinancialDate, string tcSegmenttype, string tcFileName, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -138,7 +138,7 @@ namespace FenraTo.MISReportProxy {
         /// The account-or-operator flag and the ignore flag are forwarded as given. No range check
         /// is done here; the business layer or service decides which values are valid.
         /// </summary>
-        public void getAuditMFNotionalAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState) {
+        public void getAuditMFNotionalAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -166,7 +166,7 @@ namespace FenraTo.MISReportProxy {
             }).Start();
             }
         
-        public void getAuditTerminalBrokAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, object userState) {
+        public void getAuditTerminalBrokAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -198,7 +198,7 @@ namespace FenraTo.MISReportProxy {
         /// The public name says Details, but in two-tier mode it calls the business method
         /// getAuditStateDtls. The remote path calls getAuditStateDetails.
         /// </summary>
-        public void getAuditStateDetailsAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState) {
+        public void getAuditStateDetailsAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -226,7 +226,7 @@ namespace FenraTo.MISReportProxy {
             }).Start();
             }
         
-        public void getAuditBenMasterAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState) {
+        public void getAuditBenMasterAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -254,7 +254,7 @@ namespace FenraTo.MISReportProxy {
             }).Start();
             }
         
-        public void getAuditLockTableAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState) {
+        public void getAuditLockTableAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -282,7 +282,7 @@ namespace FenraTo.MISReportProxy {
             }).Start();
             }
         
-        public void getAuditOpeningBalAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState) {
+        public void getAuditOpeningBalAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -310,7 +310,7 @@ namespace FenraTo.MISReportProxy {
             }).Start();
             }
         
-        public void getAuditHavalaAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState) {
+        public void getAuditHavalaAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -338,7 +338,7 @@ namespace FenraTo.MISReportProxy {
             }).Start();
             }
         
-        public void getAuditBillSumAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState) {
+        public void getAuditBillSumAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -366,7 +366,7 @@ namespace FenraTo.MISReportProxy {
             }).Start();
             }
         
-        public void getAuditNoDeliveryAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState) {
+        public void getAuditNoDeliveryAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -397,7 +397,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// OptionType is passed through unchecked, just like the other arguments.
         /// </summary>
-        public void getHrtBlockAuditAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, string OptionType, object userState) {
+        public void getHrtBlockAuditAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, string OptionType, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -425,7 +425,7 @@ namespace FenraTo.MISReportProxy {
             }).Start();
             }
         
-        public void getEmailregisterAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState) {
+        public void getEmailregisterAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -456,7 +456,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// Unlike the report calls, the result here is a string, not a zip file wrapper.
         /// </summary>
-        public void InsertEmailLogAsync(string filePath, string fileName, object userState) {
+        public void InsertEmailLogAsync(string filePath, string fileName, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 string mResult = null;
@@ -487,7 +487,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// Returns a zip result plus a string reported through p_opType.
         /// </summary>
-        public void dosEmailLogRegAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState) {
+        public void dosEmailLogRegAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -525,7 +525,7 @@ namespace FenraTo.MISReportProxy {
         /// <summary>
         /// Takes no inputs apart from userState. Each call still starts its own thread.
         /// </summary>
-        public void getPledgeCodeAsync(object userState) {
+        public void getPledgeCodeAsync(object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -553,7 +553,7 @@ namespace FenraTo.MISReportProxy {
             }).Start();
             }
         
-        public void getomnyfileexpAsync(System.DateTime tdTransactionDate, System.DateTime tdFinancialDate, string tcSegmenttype, string tcFileName, object userState) {
+        public void getomnyfileexpAsync(System.DateTime tdTransactionDate, System.DateTime tdFinancialDate, string tcSegmenttype, string tcFileName, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -591,7 +591,7 @@ namespace FenraTo.MISReportProxy {
         /// PreFinancialYear is forwarded as a string without parsing here, so its format is
         /// whatever the business layer or service expects.
         /// </summary>
-        public void getInspBookofAccountsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate,string PreFinancialYear, object userState) {
+        public void getInspBookofAccountsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate,string PreFinancialYear, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;
@@ -623,7 +623,7 @@ namespace FenraTo.MISReportProxy {
         /// The list is captured by the thread closure and read later on the worker thread. Changing
         /// it from the UI thread before the export finishes affects what is exported.
         /// </summary>
-        public void ExportInspBookofAccountsAsync(System.Collections.Generic.List<Model.InspBookofAcctsSC> _listBookAc, object userState) {
+        public void ExportInspBookofAccountsAsync(System.Collections.Generic.List<Model.InspBookofAcctsSC> _listBookAc, object userState = null) {
             new System.Threading.Thread(delegate()
             {
                 Model.clsZipFile mResult = null;

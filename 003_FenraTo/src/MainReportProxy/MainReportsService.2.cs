@@ -8,7 +8,7 @@ namespace FenraTo.MainReportProxy {
 
     [ServiceContract(Namespace="", ConfigurationName="MainReportProxy.MainReportsService")]
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    public interface MainReportsService
+    public partial interface MainReportsService
     {
         [OperationContract(Action="urn:MainReportsService/Print", ReplyAction="urn:MainReportsService/PrintResponse")]
         [FaultContract(typeof(string), Action="urn:MainReportsService/PrintStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]

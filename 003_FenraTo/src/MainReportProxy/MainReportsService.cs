@@ -9,55 +9,8 @@ namespace FenraTo.MainReportProxy
 
     [GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     [ServiceContractAttribute(ConfigurationName="MainReportsService")]
-    public interface MainReportsService
+    public partial interface MainReportsService
     {
-        [OperationContractAttribute(Action="MainReportsService/UpdateProcessCashbankLog", ReplyAction="MainReportsService/UpdateProcessCashbankLogResponse")]
-        string UpdateProcessCashbankLog(out string FilePath, List<GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, List<getSeriesmaster> PickupSearies);
-
-        [OperationContractAttribute(Action="MainReportsService/getCashBankLOGReport", ReplyAction="MainReportsService/getCashBankLOGReportResponse")]
-        clsZipFile getCashBankLOGReport(out string p_OutputType, string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear);
-
-        [OperationContractAttribute(Action="MainReportsService/getJournalRegister", ReplyAction="MainReportsService/getJournalRegisterResponse")]
-        clsZipFile getJournalRegister(string tcOptionType, out System.Collections.Generic.List<string> RoleButton);
-
-        [OperationContractAttribute(Action="MainReportsService/getJVSeries", ReplyAction="MainReportsService/getJVSeriesResponse")]
-        clsZipFile getJVSeries(string tcMainstring);
-
-        [OperationContractAttribute(Action="MainReportsService/getJournalvoucherRefresh", ReplyAction="MainReportsService/getJournalvoucherRefreshResponse")]
-        clsZipFile getJournalvoucherRefresh(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, string PreFinancialYear);
-
-        [OperationContractAttribute(Action="MainReportsService/getDosReportJournalvoucher", ReplyAction="MainReportsService/getDosReportJournalvoucherResponse")]
-        clsZipFile getDosReportJournalvoucher(out string p_OutputType, string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear);
-
-        [OperationContractAttribute(Action="MainReportsService/getCashBankChkrMakerDeatils", ReplyAction="MainReportsService/getCashBankChkrMakerDeatilsResponse")]
-        clsZipFile getCashBankChkrMakerDeatils();
-
-        [OperationContractAttribute(Action="MainReportsService/getCashbankcheckermakerRefresh", ReplyAction="MainReportsService/getCashbankcheckermakerRefreshResponse")]
-        clsZipFile getCashbankcheckermakerRefresh(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear);
-
-        [OperationContractAttribute(Action="MainReportsService/getDosCashbankcheckermaker", ReplyAction="MainReportsService/getDosCashbankcheckermakerResponse")]
-        clsZipFile getDosCashbankcheckermaker(out string p_OutputType, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnFileType, int tncopies, string tcfilename, string tcVouchertyp, string PreFinancialYear);
-
-        [OperationContractAttribute(Action="MainReportsService/ImportDPCDetails", ReplyAction="MainReportsService/ImportDPCDetailsResponse")]
-        string ImportDPCDetails(out Model.clsZipFile BadFile, string tcFilename, string tcOptionName, string tcExch, System.DateTime tdDateTime, string tcMainFileName);
-
-        [OperationContractAttribute(Action="MainReportsService/ClientWiseDPCDetails", ReplyAction="MainReportsService/ClientWiseDPCDetailsResponse")]
-        clsZipFile ClientWiseDPCDetails(out string cFileName, out string CsvFileName, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, int tnCreditInterest, int tnExcludefo, int tnSetoff, string tcExchangecode, int tnIncludemargin, int tnChargeabove);
-
-        [OperationContractAttribute(Action="MainReportsService/getClientList", ReplyAction="MainReportsService/getClientListResponse")]
-        clsZipFile getClientList();
-
-        [OperationContractAttribute(Action="MainReportsService/JvParamList", ReplyAction="MainReportsService/JvParamListResponse")]
-        string JvParamList(out Model.clsZipFile SaveFile, Model.JvImportparam vJvImportparam);
-
-        [OperationContractAttribute(Action="MainReportsService/getNCDClientBen", ReplyAction="MainReportsService/getNCDClientBenResponse")]
-        clsZipFile getNCDClientBen();
-
-        [OperationContractAttribute(Action="MainReportsService/ImportMarginStatement", ReplyAction="MainReportsService/ImportMarginStatementResponse")]
-        string ImportMarginStatement(string tcFilename, string tcOptionName, System.DateTime tdTransactionDate, System.Collections.Generic.List<GetMarRiskMonitor> lstMarginOption, string tdBenDPID, string strSegment, string strExchange, int iIsMutual, string lcmainfilename);
-
-        [OperationContractAttribute(Action="MainReportsService/getNotionalProfitLossSummary", ReplyAction="MainReportsService/getNotionalProfitLossSummaryResponse")]
-        clsZipFile getNotionalProfitLossSummary(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter);
     }
 
     [DebuggerStepThroughAttribute()]
@@ -96,7 +49,7 @@ namespace FenraTo.MainReportProxy
 
         public event getNotionalProfitLossSummaryCompletedEventHandler getNotionalProfitLossSummaryCompleted;
 
-        public void UpdateProcessCashbankLogAsync(List<GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, List<getSeriesmaster> PickupSearies, object userState)
+        public void UpdateProcessCashbankLogAsync(List<GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, List<getSeriesmaster> PickupSearies, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -131,7 +84,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getCashBankLOGReportAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState)
+        public void getCashBankLOGReportAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -166,7 +119,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getJournalRegisterAsync(string tcOptionType, object userState)
+        public void getJournalRegisterAsync(string tcOptionType, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -201,7 +154,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getJVSeriesAsync(string tcMainstring, object userState)
+        public void getJVSeriesAsync(string tcMainstring, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -234,7 +187,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getJournalvoucherRefreshAsync(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, string PreFinancialYear, object userState)
+        public void getJournalvoucherRefreshAsync(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, string PreFinancialYear, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -267,7 +220,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getDosReportJournalvoucherAsync(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState)
+        public void getDosReportJournalvoucherAsync(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -302,7 +255,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getCashBankChkrMakerDeatilsAsync(object userState)
+        public void getCashBankChkrMakerDeatilsAsync(object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -335,7 +288,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getCashbankcheckermakerRefreshAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear, object userState)
+        public void getCashbankcheckermakerRefreshAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -368,7 +321,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getDosCashbankcheckermakerAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnFileType, int tncopies, string tcfilename, string tcVouchertyp, string PreFinancialYear, object userState)
+        public void getDosCashbankcheckermakerAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnFileType, int tncopies, string tcfilename, string tcVouchertyp, string PreFinancialYear, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -403,7 +356,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void ImportDPCDetailsAsync(string tcFilename, string tcOptionName, string tcExch, System.DateTime tdDateTime, string tcMainFileName, object userState)
+        public void ImportDPCDetailsAsync(string tcFilename, string tcOptionName, string tcExch, System.DateTime tdDateTime, string tcMainFileName, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -438,7 +391,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void ClientWiseDPCDetailsAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, int tnCreditInterest, int tnExcludefo, int tnSetoff, string tcExchangecode, int tnIncludemargin, int tnChargeabove, object userState)
+        public void ClientWiseDPCDetailsAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, int tnCreditInterest, int tnExcludefo, int tnSetoff, string tcExchangecode, int tnIncludemargin, int tnChargeabove, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -475,7 +428,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getClientListAsync(object userState)
+        public void getClientListAsync(object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -508,7 +461,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void JvParamListAsync(Model.JvImportparam vJvImportparam, object userState)
+        public void JvParamListAsync(Model.JvImportparam vJvImportparam, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -543,7 +496,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getNCDClientBenAsync(object userState)
+        public void getNCDClientBenAsync(object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -576,7 +529,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void ImportMarginStatementAsync(string tcFilename, string tcOptionName, System.DateTime tdTransactionDate, System.Collections.Generic.List<Model.GetMarRiskMonitor> lstMarginOption, string tdBenDPID, string strSegment, string strExchange, int iIsMutual, string lcmainfilename, object userState)
+        public void ImportMarginStatementAsync(string tcFilename, string tcOptionName, System.DateTime tdTransactionDate, System.Collections.Generic.List<Model.GetMarRiskMonitor> lstMarginOption, string tdBenDPID, string strSegment, string strExchange, int iIsMutual, string lcmainfilename, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -609,7 +562,7 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        public void getNotionalProfitLossSummaryAsync(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, object userState)
+        public void getNotionalProfitLossSummaryAsync(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {

@@ -1,19 +1,5 @@
 namespace FenraTo.MainReportProxy {
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<FenraTo.MainReportProxy.MainReportsService>, FenraTo.MainReportProxy.MainReportsService {
-        /// <summary>
-        /// Each call returns at once and never waits for the remote job. The work runs on a
-        /// thread-pool task started here, so the caller gets no result, no completion signal and no
-        /// exception from this method. Any failure in creating the channel or sending the request
-        /// stays inside that task. Since the task is never observed, under .NET Framework 4.5
-        /// defaults such a failure does not end the process and is simply lost.
-        /// </summary>
-        public void getDosFileAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorestartdate, int tnIgnoreExchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, string tcFirmFilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, string tcProductcode, string ctxtFilename, int tnCopies, string gcTelnoFen, string lcReportSelect, string BalanceCheck, bool gcSetupDate, bool gcSetupTime, string lcReportNo, string ChkBreakup, string lcReportType, string PreFinancialYear, object userState=null) {
-            // A fresh channel is built from the shared ChannelFactory on every call, so concurrent
-            // calls do not share channel state. This method does not close or abort the channel it
-            // creates. The lambda captures the parameters, and they are read only when the task
-            // runs, which can be after this method has returned.
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().getDosFileAsync(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorestartdate, tnIgnoreExchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tcProductcode, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, BalanceCheck, gcSetupDate, gcSetupTime, lcReportNo, ChkBreakup, lcReportType, PreFinancialYear, userState));
-        }
         
         /// <summary>
         /// The parameter order here differs from getDosFileAsync: the data session id comes first,
@@ -93,63 +79,6 @@ namespace FenraTo.MainReportProxy {
         /// </summary>
         public void MargincsvexportAsync(int tnDatasessionid, string tcBackend, System.DateTime tdEnddate, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, System.DateTime tdMarketdate, System.DateTime tdVardate, string tcFilepath, int tnScripvarmargin, object userState=null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().MargincsvexportAsync(tnDatasessionid, tcBackend, tdEnddate, tdTodaydate, tdBentopooldate, tdMarketdate, tdVardate, tcFilepath, tnScripvarmargin, userState));
-        }
-        
-        public void MarginClientListAsync(System.DateTime tdTodaydate, System.DateTime tdTranlessdate, int tnAngleNumber, string tcClientfilter, string tcClientNameFilter, int tnExcludeeconfirm, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, System.DateTime tdVardate, int tnSegment, object userState=null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().MarginClientListAsync(tdTodaydate, tdTranlessdate, tnAngleNumber, tcClientfilter, tcClientNameFilter, tnExcludeeconfirm, tnPrintonlybounced, tnPrintonlyFailures, tnIgnoreinstitution, tdVardate, tnSegment, userState));
-        }
-        
-        /// <summary>
-        /// ExistingZipFileName and tcFilepath are forwarded unchanged, and nothing here checks
-        /// whether they exist.
-        /// </summary>
-        public void MarginclientdigitallistAsync(System.DateTime tdTransactiondate, System.DateTime tdTranlessdate, int tnAngleselection, int tnDatasessionid, string tcClientfilter, string tcClientnamefilter, int tnExcludeeconfirm, string tcDigitalprovider, string tcFilepath, string ExistingZipFileName, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, System.DateTime tdVardate, int tnSegment, object userState=null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().MarginclientdigitallistAsync(tdTransactiondate, tdTranlessdate, tnAngleselection, tnDatasessionid, tcClientfilter, tcClientnamefilter, tnExcludeeconfirm, tcDigitalprovider, tcFilepath, ExistingZipFileName, tnPrintonlybounced, tnPrintonlyFailures, tnIgnoreinstitution, tdVardate, tnSegment, userState));
-        }
-        
-        public void MarginStatusDeclarationDetAsync(object userState=null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().MarginStatusDeclarationDetAsync(userState));
-        }
-        
-        public void getSelectionDetailsAsync(object userState=null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().getSelectionDetailsAsync(userState));
-        }
-        
-        public void getSelctDetailsAsync(string OptName, object userState=null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().getSelctDetailsAsync(OptName, userState));
-        }
-        
-        public void getSelectionDetailsForPrintAsync(object userState=null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().getSelectionDetailsForPrintAsync(userState));
-        }
-        
-        public void getAccountsAsync(object userState=null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().getAccountsAsync(userState));
-        }
-        
-        /// <summary>
-        /// strQuery is forwarded verbatim to the service, with no escaping or validation on this
-        /// side.
-        /// </summary>
-        public void getAccountsAccCriteriaAsync(string strQuery, object userState=null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().getAccountsAccCriteriaAsync(strQuery, userState));
-        }
-        
-        /// <summary>
-        /// The filter objects are captured by reference, as with the bill lists above. Changes made
-        /// to them after the call returns may reach the service.
-        /// </summary>
-        public void getFinanceGridAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinancialGridFilter, bool IsLedgerTableUsed, object userState=null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().getFinanceGridAsync(objFinanceFilterCriteria, objFinancialGridFilter, IsLedgerTableUsed, userState));
-        }
-        
-        /// <summary>
-        /// This has both tnIgnoreExchange and tnParticularexchange as separate flags, plus
-        /// tnParticularbranch. They are passed through independently, with no consistency check
-        /// between them.
-        /// </summary>
-        public void getFinancialStatementGridAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorestartdate, int tnIgnoreExchange, int tnParticularexchange, string tcExchangecode, int tnParticularbranch, string tcBranchcode, string tcFirmFilter, int tnEconfirmFlag, int tnPrintacctwithouttran, object userState=null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.ChannelFactory.CreateChannel().getFinancialStatementGridAsync(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorestartdate, tnIgnoreExchange, tnParticularexchange, tcExchangecode, tnParticularbranch, tcBranchcode, tcFirmFilter, tnEconfirmFlag, tnPrintacctwithouttran, userState));
         }
     }
 }

@@ -21,7 +21,7 @@ namespace FenraTo.MainReportProxy
         /// Loads the finance selection details, together with the two colour indicators, in the
         /// background.
         /// </summary>
-        public void getSelectionDetailsAsync(object userState)
+        public void getSelectionDetailsAsync(object userState = null)
         {
             if (TwoTier)
             {
@@ -89,7 +89,7 @@ namespace FenraTo.MainReportProxy
         /// OptName is passed unchanged to both the business layer and the service, with no check
         /// for null or empty here.
         /// </summary>
-        public void getSelctDetailsAsync(string OptName, object userState)
+        public void getSelctDetailsAsync(string OptName, object userState = null)
         {
             if (TwoTier)
             {
@@ -142,7 +142,7 @@ namespace FenraTo.MainReportProxy
         /// </summary>
         public event EventHandler<getSelectionDetailsForPrintCompletedEventArgs> getSelectionDetailsForPrintCompleted;
 
-        public void getSelectionDetailsForPrintAsync(object userState)
+        public void getSelectionDetailsForPrintAsync(object userState = null)
         {
             if (TwoTier)
             {
@@ -199,7 +199,7 @@ namespace FenraTo.MainReportProxy
         /// Loads the account list with no filter arguments. Only userState travels from the caller
         /// to the handler.
         /// </summary>
-        public void getAccountsAsync(object userState)
+        public void getAccountsAsync(object userState = null)
         {
             if (TwoTier)
             {
@@ -260,7 +260,7 @@ namespace FenraTo.MainReportProxy
         /// strQuery is passed unchanged to the business layer or the service. This proxy does not
         /// check or alter it.
         /// </summary>
-        public void getAccountsAccCriteriaAsync(string strQuery, object userState)
+        public void getAccountsAccCriteriaAsync(string strQuery, object userState = null)
         {
             if (TwoTier)
             {
@@ -316,7 +316,7 @@ namespace FenraTo.MainReportProxy
         /// The filter objects are captured by reference into the background lambda. Changing them
         /// after this call returns can change what the local branch reads while it is running.
         /// </summary>
-        public void getFinanceGridAsync(FinanceFilterCriteria objFinanceFilterCriteria, FinancialGridFilter objFinancialGridFilter, bool IsLedgerTableUsed, object userState)
+        public void getFinanceGridAsync(FinanceFilterCriteria objFinanceFilterCriteria, FinancialGridFilter objFinancialGridFilter, bool IsLedgerTableUsed, object userState = null)
         {
             if (TwoTier)
             {
@@ -377,7 +377,7 @@ namespace FenraTo.MainReportProxy
         /// </summary>
         public void getFinancialStatementGridAsync(DateTime tdStartdate, DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection,
             int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorestartdate, int tnIgnoreExchange,
-            int tnParticularexchange, string tcExchangecode, int tnParticularbranch, string tcBranchcode, string tcFirmFilter, int tnEconfirmFlag, int tnPrintacctwithouttran, object userState)
+            int tnParticularexchange, string tcExchangecode, int tnParticularbranch, string tcBranchcode, string tcFirmFilter, int tnEconfirmFlag, int tnPrintacctwithouttran, object userState = null)
         {
             if (TwoTier)
             {
@@ -438,7 +438,7 @@ namespace FenraTo.MainReportProxy
         /// last.
         /// </summary>
         public void getClientSubInfoAsync(int tnAngleselection,
-                    int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string tcBackend, object userState)
+                    int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string tcBackend, object userState = null)
         {
             if (TwoTier)
             {
@@ -495,7 +495,7 @@ namespace FenraTo.MainReportProxy
         /// <summary>
         /// ClientCode is passed through unchanged, with no check here for null or empty.
         /// </summary>
-        public void getFirmNumbersAccCodeAsync(string ClientCode, object userState)
+        public void getFirmNumbersAccCodeAsync(string ClientCode, object userState = null)
         {
             if (TwoTier)
             {
@@ -550,7 +550,7 @@ namespace FenraTo.MainReportProxy
         /// <summary>
         /// strQuery is passed unchanged to either branch. This proxy does not check or alter it.
         /// </summary>
-        public void getFinalSumAccCriteriaAsync(string strQuery, object userState)
+        public void getFinalSumAccCriteriaAsync(string strQuery, object userState = null)
         {
             if (TwoTier)
             {
@@ -602,7 +602,7 @@ namespace FenraTo.MainReportProxy
         /// </summary>
         public event EventHandler<getFirmWithoutCurrentCompletedEventArgs> getFirmWithoutCurrentCompleted;
 
-        public void getFirmWithoutCurrentAsync(object userState)
+        public void getFirmWithoutCurrentAsync(object userState = null)
         {
             if (TwoTier)
             {
@@ -660,7 +660,7 @@ namespace FenraTo.MainReportProxy
         /// these are strings, swapping them would still compile, so their order needs care when
         /// editing.
         /// </summary>
-        public void getClientlisttableAsync(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend, object userState)
+        public void getClientlisttableAsync(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend, object userState = null)
         {
             if (TwoTier)
             {
@@ -717,7 +717,7 @@ namespace FenraTo.MainReportProxy
         /// The file details and filter objects are shared with the background thread by reference,
         /// not copied here.
         /// </summary>
-        public void getClientListDOSAsync(int tnAngleselection, string tcMainstring, FileDetailsFinStatement objFileDetailsFinStatement, FinancialGridFilter objFinancialGridFilter, FinanceFilterCriteria objFinanceFilterCriteria, object userState)
+        public void getClientListDOSAsync(int tnAngleselection, string tcMainstring, FileDetailsFinStatement objFileDetailsFinStatement, FinancialGridFilter objFinancialGridFilter, FinanceFilterCriteria objFinanceFilterCriteria, object userState = null)
         {
             if (TwoTier)
             {
@@ -769,7 +769,7 @@ namespace FenraTo.MainReportProxy
         /// </summary>
         public event EventHandler<getDOSFinConfirmCompletedEventArgs> getDOSFinConfirmCompleted;
 
-        public void getDOSFinConfirmAsync(string tcMainstring, FileDetailsFinStatement objFileDetailsFinStatement, FinancialGridFilter objFinancialGridFilter, FinanceFilterCriteria objFinanceFilterCriteria, object userState)
+        public void getDOSFinConfirmAsync(string tcMainstring, FileDetailsFinStatement objFileDetailsFinStatement, FinancialGridFilter objFinancialGridFilter, FinanceFilterCriteria objFinanceFilterCriteria, object userState = null)
         {
             if (TwoTier)
             {
@@ -828,7 +828,7 @@ namespace FenraTo.MainReportProxy
         /// is running can change what the business layer reads.
         /// </summary>
         public void getOpeningBalanceAsync(int tnAngleselection,
-                            FinanceFilterCriteria objFinanceFilterCriteria, string _ClientCode, List<AllCompanies> listFirmsWithoutCurrent, DateTime _StartDate, object userState)
+                            FinanceFilterCriteria objFinanceFilterCriteria, string _ClientCode, List<AllCompanies> listFirmsWithoutCurrent, DateTime _StartDate, object userState = null)
         {
             if (TwoTier)
             {

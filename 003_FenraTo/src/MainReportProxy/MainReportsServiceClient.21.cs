@@ -10,7 +10,6 @@ namespace FenraTo.MainReportProxy
     {
         #region Margin Account Status
 
-        public event EventHandler<MarginclientdigitallistCompletedEventArgs> MarginclientdigitallistCompleted;
 
         /// <summary>
         /// Starts the margin client digital list in the background and reports it through
@@ -21,7 +20,7 @@ namespace FenraTo.MainReportProxy
         public void MarginclientdigitallistAsync(DateTime tdTransactiondate, DateTime tdTranlessdate,
             int tnAngleselection, int tnDatasessionid, string tcClientfilter, string tcClientnamefilter, int tnExcludeeconfirm,
             string tcDigitalprovider, string tcFilepath, string ExistingZipFileName, int tnPrintonlybounced,
-            int tnPrintonlyFailures, int tnIgnoreinstitution, DateTime tdVardate, int tnSegment, object userState)
+            int tnPrintonlyFailures, int tnIgnoreinstitution, DateTime tdVardate, int tnSegment, object userState = null)
         {
             // TwoTier selects where the work runs. When it is true, the business layer runs in
             // this process as the current user. Otherwise the call goes through a report service
@@ -99,11 +98,6 @@ namespace FenraTo.MainReportProxy
         #endregion
         #region Margin Client Listing
 
-        /// <summary>
-        /// Raised on the dispatcher thread. Results carries two entries: the zip result at index 0
-        /// and the csv file name at index 1.
-        /// </summary>
-        public event EventHandler<MargincsvexportCompletedEventArgs> MargincsvexportCompleted;
 
         /// <summary>
         /// The csv file name is copied into Results[1], so the handler gets back the name it asked
@@ -158,16 +152,11 @@ namespace FenraTo.MainReportProxy
         }
 
         /// <summary>
-        /// Raised on the dispatcher thread with the zip result at Results[0].
-        /// </summary>
-        public event EventHandler<MarginClientListCompletedEventArgs> MarginClientListCompleted;
-
-        /// <summary>
         /// The two branches take different argument lists. The remote call has no data session id,
         /// while the local business layer takes one by ref.
         /// </summary>
         public void MarginClientListAsync(DateTime tdTodaydate, DateTime tdTranlessdate, int tnAngleNumber,
-                string tcClientfilter, string tcClientNameFilter, int tnExcludeeconfirm, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, DateTime tdVardate, int tnSegment, object userState)
+                string tcClientfilter, string tcClientNameFilter, int tnExcludeeconfirm, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, DateTime tdVardate, int tnSegment, object userState = null)
         {
             if (TwoTier)
             {
@@ -228,26 +217,15 @@ namespace FenraTo.MainReportProxy
                 }).BeginInvoke(null, null);
             }
         }
-
-
-
         #endregion
-
-
-
         #region margin mailing declaration request file
 
-        /// <summary>
-        /// Results holds the zip result at index 0 and the download location at index 1. Handlers
-        /// read them by position, so the order of the array built below must not change.
-        /// </summary>
-        public event EventHandler<MarginStatusDeclarationDetCompletedEventArgs> MarginStatusDeclarationDetCompleted;
 
         /// <summary>
         /// Takes no inputs besides userState. The business layer or the service decides what to
         /// return and where it is located.
         /// </summary>
-        public void MarginStatusDeclarationDetAsync(object userState)
+        public void MarginStatusDeclarationDetAsync(object userState = null)
         {
             if (TwoTier)
             {

@@ -6,7 +6,7 @@ namespace FenraTo.MainReportProxy {
         /// event carries no result, only the exception, if any. The caller should not change
         /// _EmailParam until the event fires, because the background task reads it later.
         /// </summary>
-        public void SendEmailAsync(Model.EmailParameter _EmailParam, object userState) {
+        public void SendEmailAsync(Model.EmailParameter _EmailParam, object userState = null) {
             // The callback is created once and kept for the life of the client. Later calls reuse
             // it.
             if ((this.onBegincom == null)) {
@@ -58,7 +58,7 @@ namespace FenraTo.MainReportProxy {
         /// Gets the financial report name as a string. If the call fails, the result is null and
         /// the exception is in Error.
         /// </summary>
-        public void GetFinancialReportNameAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, object userState) {
+        public void GetFinancialReportNameAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, object userState = null) {
             if ((this.ongetFinancialReportName == null)) {
                 this.ongetFinancialReportName = new System.Threading.SendOrPostCallback(this.OngetFinancialReportNameCompleted);
             }
@@ -98,7 +98,7 @@ namespace FenraTo.MainReportProxy {
         /// filter arguments are passed through unchanged, and in the same order, to both the
         /// business layer and the service.
         /// </summary>
-        public void getConfirmStatementDosFileAsync(string ClientCode, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria, Model.ConfirmStateFilterCriteria objConfirmStateFilterCriteria, object userState) {
+        public void getConfirmStatementDosFileAsync(string ClientCode, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria, Model.ConfirmStateFilterCriteria objConfirmStateFilterCriteria, object userState = null) {
             if ((this.ongetConfirmStatementDosFile == null)) {
                 this.ongetConfirmStatementDosFile = new System.Threading.SendOrPostCallback(this.OngetConfirmStatementDosFileCompleted);
             }
@@ -133,7 +133,7 @@ namespace FenraTo.MainReportProxy {
         /// Gets the confirmation report name from the notional profit and loss criteria. The result
         /// is null on failure.
         /// </summary>
-        public void GetConfirmReportNameAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
+        public void GetConfirmReportNameAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState = null) {
             if ((this.ongetConfirmReportName == null)) {
                 this.ongetConfirmReportName = new System.Threading.SendOrPostCallback(this.OngetConfirmReportNameCompleted);
             }
@@ -170,7 +170,7 @@ namespace FenraTo.MainReportProxy {
         /// argument order has to match the business layer call and the service call exactly, since
         /// many of the arguments share the types int and string.
         /// </summary>
-        public void getoleBilldisplayAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, int tnIgnoreexchange, bool tlJustdownload, bool tlFullscripname, string tcClientcode, string tcOperationtype, string tcFirmValue, object userState) {
+        public void getoleBilldisplayAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, int tnIgnoreexchange, bool tlJustdownload, bool tlFullscripname, string tcClientcode, string tcOperationtype, string tcFirmValue, object userState = null) {
             if ((this.ongetoleBilldisplay == null)) {
                 this.ongetoleBilldisplay = new System.Threading.SendOrPostCallback(this.OngetoleBilldisplayCompleted);
             }
@@ -227,7 +227,7 @@ namespace FenraTo.MainReportProxy {
         /// register business class. The method names differ between the two paths: ClientList in
         /// the business layer and ClientListDet on the service.
         /// </summary>
-        public void ClientListDetAsync(string lcFilter, object userState) {
+        public void ClientListDetAsync(string lcFilter, object userState = null) {
             if ((this.onClientListDet == null)) {
                 this.onClientListDet = new System.Threading.SendOrPostCallback(this.OnClientListDetCompleted);
             }
@@ -261,7 +261,7 @@ namespace FenraTo.MainReportProxy {
         /// <summary>
         /// Gets the depository master. It takes no inputs apart from userState.
         /// </summary>
-        public void DPIDMasterDetAsync(object userState) {
+        public void DPIDMasterDetAsync(object userState = null) {
             if ((this.onDPIDMasterDet == null)) {
                 this.onDPIDMasterDet = new System.Threading.SendOrPostCallback(this.OnDPIDMasterDetCompleted);
             }
@@ -296,7 +296,7 @@ namespace FenraTo.MainReportProxy {
         /// Gets the branch master. The two-tier path uses the same business class as the stock
         /// register.
         /// </summary>
-        public void BranchMasterAsync(object userState) {
+        public void BranchMasterAsync(object userState = null) {
             if ((this.onBranchMaster == null)) {
                 this.onBranchMaster = new System.Threading.SendOrPostCallback(this.OnBranchMasterCompleted);
             }
@@ -331,7 +331,7 @@ namespace FenraTo.MainReportProxy {
         /// Loads the stock register data. The business method is StockRegister, and the service
         /// operation is StockRegLoadData.
         /// </summary>
-        public void StockRegLoadDataAsync(object userState) {
+        public void StockRegLoadDataAsync(object userState = null) {
             if ((this.onStockRegLoadData == null)) {
                 this.onStockRegLoadData = new System.Threading.SendOrPostCallback(this.OnStockRegLoadDataCompleted);
             }
@@ -365,7 +365,7 @@ namespace FenraTo.MainReportProxy {
         /// <summary>
         /// Sets the pledge-in-transit state. Besides the file, it returns a flag.
         /// </summary>
-        public void SetPOATransitAsync(Model.POAStockinTransit poaStockintransit, object userState) {
+        public void SetPOATransitAsync(Model.POAStockinTransit poaStockintransit, object userState = null) {
             if ((this.onSetPOATransit == null)) {
                 this.onSetPOATransit = new System.Threading.SendOrPostCallback(this.OnSetPOATransitCompleted);
             }
@@ -407,7 +407,7 @@ namespace FenraTo.MainReportProxy {
         /// <summary>
         /// Gets basket data for a transaction date and a client filter.
         /// </summary>
-        public void BasketAsync(string tcExchgroupvallan, string tcClientfilter, System.DateTime tdTransactiondate, object userState) {
+        public void BasketAsync(string tcExchgroupvallan, string tcClientfilter, System.DateTime tdTransactiondate, object userState = null) {
             if ((this.onBasket == null)) {
                 this.onBasket = new System.Threading.SendOrPostCallback(this.OnBasketCompleted);
             }
@@ -443,7 +443,7 @@ namespace FenraTo.MainReportProxy {
         /// two file name inputs, tcFilename and tcfilename, which differ only in case. Both are
         /// passed on separately in the same positions, so keep them apart.
         /// </summary>
-        public void getDosBasketAsync(string tcFilename, System.DateTime tdTransactiondate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState) {
+        public void getDosBasketAsync(string tcFilename, System.DateTime tdTransactiondate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState = null) {
             if ((this.ongetDosBasket == null)) {
                 this.ongetDosBasket = new System.Threading.SendOrPostCallback(this.OngetDosBasketCompleted);
             }
@@ -482,7 +482,7 @@ namespace FenraTo.MainReportProxy {
         /// <summary>
         /// Gets transaction details for one date and option type.
         /// </summary>
-        public void getTransactionDetailsAsync(System.DateTime tdTransactiondate, string Optiontyp, object userState) {
+        public void getTransactionDetailsAsync(System.DateTime tdTransactiondate, string Optiontyp, object userState = null) {
             if ((this.ongetTransactionDetails == null)) {
                 this.ongetTransactionDetails = new System.Threading.SendOrPostCallback(this.OngetTransactionDetailsCompleted);
             }
@@ -519,7 +519,7 @@ namespace FenraTo.MainReportProxy {
         /// still compile. The caller should not change _SauRegParam until the completed event
         /// fires.
         /// </summary>
-        public void getSaudaregisterRefreshAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string Option, int tnZeroBrokerage, System.DateTime DtStartDate, System.DateTime DtEndDate, bool tlIgnoreDate, int tcselection, int tnIgnoreLMS, int tnIgnoreNRI, int tnIgnoreSEBIMTF, Model.SauRegParam _SauRegParam, object userState) {
+        public void getSaudaregisterRefreshAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string Option, int tnZeroBrokerage, System.DateTime DtStartDate, System.DateTime DtEndDate, bool tlIgnoreDate, int tcselection, int tnIgnoreLMS, int tnIgnoreNRI, int tnIgnoreSEBIMTF, Model.SauRegParam _SauRegParam, object userState = null) {
             if ((this.ongetSaudaregisterRefresh == null)) {
                 this.ongetSaudaregisterRefresh = new System.Threading.SendOrPostCallback(this.OngetSaudaregisterRefreshCompleted);
             }
@@ -554,7 +554,7 @@ namespace FenraTo.MainReportProxy {
         /// Gets the demat register for a date range with settlement, scrip and client filters.
         /// IsZoom is passed straight through.
         /// </summary>
-        public void getDematregisterAsync(string tcSettlementfilter, string tcTransactiontype, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcScripfilter, string tcClientfilter, bool IsZoom, object userState) {
+        public void getDematregisterAsync(string tcSettlementfilter, string tcTransactiontype, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcScripfilter, string tcClientfilter, bool IsZoom, object userState = null) {
             if ((this.ongetDematregister == null)) {
                 this.ongetDematregister = new System.Threading.SendOrPostCallback(this.OngetDematregisterCompleted);
             }
@@ -589,7 +589,7 @@ namespace FenraTo.MainReportProxy {
         /// Produces the demat register output file and returns an output type string. The service
         /// takes the out value first. The business layer takes it last.
         /// </summary>
-        public void getDosDematregisterAsync(string tcSettlementfilter, string tcTransactiontype, System.DateTime tdTransactiondate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcScripfilter, string tcClientfilter, bool IsZoom, object userState) {
+        public void getDosDematregisterAsync(string tcSettlementfilter, string tcTransactiontype, System.DateTime tdTransactiondate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcScripfilter, string tcClientfilter, bool IsZoom, object userState = null) {
             if ((this.ongetDosDematregister == null)) {
                 this.ongetDosDematregister = new System.Threading.SendOrPostCallback(this.OngetDosDematregisterCompleted);
             }
@@ -626,7 +626,7 @@ namespace FenraTo.MainReportProxy {
         /// Gets brokerage for a list of settlements. The background task reads the list later, so
         /// the caller should leave it unchanged until completion.
         /// </summary>
-        public void getBrokerageAsync(System.Collections.Generic.List<Model.getSettlementMaster> _Settlement, System.DateTime tdStartdate, int tnAngleselection, string tcTransactiontype, object userState) {
+        public void getBrokerageAsync(System.Collections.Generic.List<Model.getSettlementMaster> _Settlement, System.DateTime tdStartdate, int tnAngleselection, string tcTransactiontype, object userState = null) {
             if ((this.ongetBrokerage == null)) {
                 this.ongetBrokerage = new System.Threading.SendOrPostCallback(this.OngetBrokerageCompleted);
             }
@@ -662,7 +662,7 @@ namespace FenraTo.MainReportProxy {
         /// between tnZeroBrokerage and tnOnlyError. On the service it comes first. Check both
         /// positions whenever a parameter is added.
         /// </summary>
-        public void getDosSaudaregisterAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string tcExchBooktyp, string tcTrnsactionType, int tnFileType, int tncopies, string tcfilename, string OptionType, int tnZeroBrokerage, int tnOnlyError, object userState) {
+        public void getDosSaudaregisterAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string tcExchBooktyp, string tcTrnsactionType, int tnFileType, int tncopies, string tcfilename, string OptionType, int tnZeroBrokerage, int tnOnlyError, object userState = null) {
             if ((this.ongetDosSaudaregister == null)) {
                 this.ongetDosSaudaregister = new System.Threading.SendOrPostCallback(this.OngetDosSaudaregisterCompleted);
             }

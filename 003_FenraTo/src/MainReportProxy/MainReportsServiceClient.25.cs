@@ -9,7 +9,7 @@ namespace FenraTo.MainReportProxy {
         /// the work itself runs on the UI thread and blocks it until it returns. Only the
         /// completion event is deferred a second time.
         /// </summary>
-        public void PaymentBatchReInitilizaionAsync(int tnBatch, object userState) {
+        public void PaymentBatchReInitilizaionAsync(int tnBatch, object userState = null) {
             // The outer BeginInvoke only queues the work, so this method returns before the batch
             // is touched. Callers must wait for PaymentBatchReInitilizaionCompleted instead of
             // reading anything straight after the call.
@@ -69,7 +69,7 @@ namespace FenraTo.MainReportProxy {
         /// This takes the file name returned by PaymentBatchReInitilizaionAsync along with the same
         /// batch number. The two calls are meant to be run as a pair.
         /// </summary>
-        public void SetPaymentBatchReInitilizaionAsync(string tcXmlfilename, int tnBatch, object userState) {
+        public void SetPaymentBatchReInitilizaionAsync(string tcXmlfilename, int tnBatch, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient p;
@@ -107,7 +107,7 @@ namespace FenraTo.MainReportProxy {
         /// This returns three results: the zip, the list of file paths and a batch result string.
         /// FilePath stays null and vBatchResult stays empty unless the call succeeds.
         /// </summary>
-        public void ChequeexportAsync(string lstDetailsFile, object userState) {
+        public void ChequeexportAsync(string lstDetailsFile, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -148,7 +148,7 @@ namespace FenraTo.MainReportProxy {
         /// The list of files is passed through unchanged on both paths. An empty or null list goes
         /// to the callee as it is.
         /// </summary>
-        public void createChequeZipAsync(List<string> lstFiles, object userState) {
+        public void createChequeZipAsync(List<string> lstFiles, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -181,7 +181,7 @@ namespace FenraTo.MainReportProxy {
                 );
         }
 
-        public void getChequeDetailsAsync(DateTime ldStartDate, DateTime ldEndDate, string lcMainString, string lcOownCode, object userState) {
+        public void getChequeDetailsAsync(DateTime ldStartDate, DateTime ldEndDate, string lcMainString, string lcOownCode, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -218,7 +218,7 @@ namespace FenraTo.MainReportProxy {
         /// Print is the only call here that returns a list of zips rather than a single one, plus a
         /// result string. On failure the list is null and lcResult is empty.
         /// </summary>
-        public void PrintAsync(List<Model.PaymentDetailsSC> lst, string tcLayout, bool tnIsPlainCheque, bool tnPrintBankDetails, bool tnPause, string tcBankCode, string p_OutputType, string ctxtFileName, int tnCopies, object userState) {
+        public void PrintAsync(List<Model.PaymentDetailsSC> lst, string tcLayout, bool tnIsPlainCheque, bool tnPrintBankDetails, bool tnPause, string tcBankCode, string p_OutputType, string ctxtFileName, int tnCopies, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -253,7 +253,7 @@ namespace FenraTo.MainReportProxy {
             );
         }
 
-        public void getPhysicalregisterAsync(DateTime tdStartDate, DateTime tdEndDate, object userState) {
+        public void getPhysicalregisterAsync(DateTime tdStartDate, DateTime tdEndDate, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -286,7 +286,7 @@ namespace FenraTo.MainReportProxy {
             );
         }
 
-        public void getMargindetailsAsync(DateTime tdStartdate, DateTime tdEnddate, string OptionTyp, object userState) {
+        public void getMargindetailsAsync(DateTime tdStartdate, DateTime tdEnddate, string OptionTyp, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -324,7 +324,7 @@ namespace FenraTo.MainReportProxy {
         /// p_OutputType is returned alongside the zip, not supplied by the caller. It starts as
         /// string.Empty until the call fills it.
         /// </summary>
-        public void getDosMarginAsync(DateTime tdStartdate, DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState) {
+        public void getDosMarginAsync(DateTime tdStartdate, DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -358,7 +358,7 @@ namespace FenraTo.MainReportProxy {
              );
         }
 
-        public void getFundReleaseClientAsync(DateTime tdTrandate, DateTime tdVoucherDate, int tnBatchnumber, string tcClientcode, DateTime tdEndDate, bool IsRaiseException, object userState) {
+        public void getFundReleaseClientAsync(DateTime tdTrandate, DateTime tdVoucherDate, int tnBatchnumber, string tcClientcode, DateTime tdEndDate, bool IsRaiseException, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -395,7 +395,7 @@ namespace FenraTo.MainReportProxy {
                 );
         }
 
-        public void getImageSEBIAsync(DateTime tdTrandate, string ClientCode, object userState) {
+        public void getImageSEBIAsync(DateTime tdTrandate, string ClientCode, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -428,7 +428,7 @@ namespace FenraTo.MainReportProxy {
                 );
         }
 
-        public void getBouncedRecordsPDFAsync(List<Model.ModSebiFlushClient> listsebi, object userState) {
+        public void getBouncedRecordsPDFAsync(List<Model.ModSebiFlushClient> listsebi, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -461,7 +461,7 @@ namespace FenraTo.MainReportProxy {
              );
         }
 
-        public void getBranchCodeAsync(string CalledFrom, object userState) {
+        public void getBranchCodeAsync(string CalledFrom, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -495,7 +495,7 @@ namespace FenraTo.MainReportProxy {
                 );
         }
 
-        public void getclientlistMainReportAsync(object userState) {
+        public void getclientlistMainReportAsync(object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -530,7 +530,7 @@ namespace FenraTo.MainReportProxy {
             );
         }
 
-        public void getSMSDetailsAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState) {
+        public void getSMSDetailsAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -564,7 +564,7 @@ namespace FenraTo.MainReportProxy {
                 );
         }
 
-        public void DosSMSDetailsAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState) {
+        public void DosSMSDetailsAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -601,7 +601,7 @@ namespace FenraTo.MainReportProxy {
 
         }
 
-        public void getZonalCompairDetailAsync(string tcoption, object userState) {
+        public void getZonalCompairDetailAsync(string tcoption, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;
@@ -637,7 +637,7 @@ namespace FenraTo.MainReportProxy {
         /// The twenty-one report arguments are forwarded in the same order to both paths. Adding or
         /// reordering one needs the same change in both calls below.
         /// </summary>
-        public void getbrokdatecompareAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, DateTime tdStartdate, DateTime tdEnddate, DateTime tdPrevstartdate, DateTime tdPrevenddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string tcSaudatype, string tcMethodofdisplay, int tnDeductSubbrokerage, int tnPreviousyear, string tcFirmFilter, object userState) {
+        public void getbrokdatecompareAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, DateTime tdStartdate, DateTime tdEnddate, DateTime tdPrevstartdate, DateTime tdPrevenddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string tcSaudatype, string tcMethodofdisplay, int tnDeductSubbrokerage, int tnPreviousyear, string tcFirmFilter, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)(() =>
             {
                 MainReportsServiceClient a;

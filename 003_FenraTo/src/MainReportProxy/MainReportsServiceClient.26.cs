@@ -10,7 +10,7 @@ namespace FenraTo.MainReportProxy {
     [DebuggerStepThroughAttribute()]
     [GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService {
-        public void getdosbrokdatecompareAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPrevstartdate, System.DateTime tdPrevenddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string tcSaudatype, string tcMethodofdisplay, int tnDeductSubbrokerage, int tnPreviousyear, string tcFirmFilter, int tnFileType, int tncopies, string tcfilename, int OrderBy, object userState) {
+        public void getdosbrokdatecompareAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPrevstartdate, System.DateTime tdPrevenddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string tcSaudatype, string tcMethodofdisplay, int tnDeductSubbrokerage, int tnPreviousyear, string tcFirmFilter, int tnFileType, int tncopies, string tcfilename, int OrderBy, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -37,7 +37,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, string tcPoaFirmnumber, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, object userState) {
+        public void NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, string tcPoaFirmnumber, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -62,7 +62,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void DosNbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, string tcPoaFirmnumber, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnFileType, int tncopies, string tcfilename, int OrderBy, int tnTransfermodeclearance, object userState) {
+        public void DosNbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, string tcPoaFirmnumber, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnFileType, int tncopies, string tcfilename, int OrderBy, int tnTransfermodeclearance, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -89,7 +89,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void GetIvrMasterDetailsAsync(string tcCommodityFirmFilter, object userState) {
+        public void GetIvrMasterDetailsAsync(string tcCommodityFirmFilter, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -118,7 +118,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void DematreversalAsync(string tcInternalfilter, string tcDematsettlementfilter, string tcInternalcode, System.DateTime tdSettleTrDate, System.DateTime tdDematTrDate, System.DateTime tdPurcTrDate, object userState) {
+        public void DematreversalAsync(string tcInternalfilter, string tcDematsettlementfilter, string tcInternalcode, System.DateTime tdSettleTrDate, System.DateTime tdDematTrDate, System.DateTime tdPurcTrDate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -143,7 +143,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void SaveDematreversalAsync(string tcXmlFilename, System.DateTime tdTransactiondate, string tcInternalcode, string tcRevExchange, string tcReverseBooktype, string tnRevSettlement, object userState) {
+        public void SaveDematreversalAsync(string tcXmlFilename, System.DateTime tdTransactiondate, string tcInternalcode, string tcRevExchange, string tcReverseBooktype, string tnRevSettlement, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -168,7 +168,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void ProvisionalauctiondrAsync(int tnDratleastavg, string tcInternalsettlementfilter, string tcCashsettlementfilter, int tnMarkuppercentage, System.DateTime tdTransactiondate, int tnApplystdrate, int tnInternalshortage, object userState) {
+        public void ProvisionalauctiondrAsync(int tnDratleastavg, string tcInternalsettlementfilter, string tcCashsettlementfilter, int tnMarkuppercentage, System.DateTime tdTransactiondate, int tnApplystdrate, int tnInternalshortage, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -193,7 +193,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void SaveProvauctiondrAsync(string tcXmlFilename, string tcReversalbooktype, int tnRevStockexchange, System.DateTime tdReversalDate, object userState) {
+        public void SaveProvauctiondrAsync(string tcXmlFilename, string tcReversalbooktype, int tnRevStockexchange, System.DateTime tdReversalDate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -218,7 +218,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getreportdetailsAsync(object userState) {
+        public void getreportdetailsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -243,7 +243,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getUserProfDownldLoctnAsync(object userState) {
+        public void getUserProfDownldLoctnAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -268,7 +268,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void CheckCommodityFirmAsync(object userState) {
+        public void CheckCommodityFirmAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 int mResult = 0;
@@ -293,7 +293,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void CombineDatFilesServAsync(System.Collections.Generic.List<Model.PDFStatus> pdfStatuslist, string RptLocation, object userState) {
+        public void CombineDatFilesServAsync(System.Collections.Generic.List<Model.PDFStatus> pdfStatuslist, string RptLocation, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -318,7 +318,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void OpenPositionLimitAsync(string tcOptionName, string tcTransDate, string tcExchange, string tcFilename, string tcFileName1, string tcFileName2, object userState) {
+        public void OpenPositionLimitAsync(string tcOptionName, string tcTransDate, string tcExchange, string tcFilename, string tcFileName1, string tcFileName2, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -343,7 +343,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void GetExchangeAsync(string Option, object userState) {
+        public void GetExchangeAsync(string Option, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -368,7 +368,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void GetCALTATRAContractScAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcScripmasterfile, object userState) {
+        public void GetCALTATRAContractScAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcScripmasterfile, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -393,7 +393,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void PoaTransferAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDematsettlementfilter, System.DateTime tdTransactiondate, string tcDepository, string tcOption, object userState) {
+        public void PoaTransferAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDematsettlementfilter, System.DateTime tdTransactiondate, string tcDepository, string tcOption, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -418,7 +418,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void PoaTransferaddAsync(string tcInstructionxmlfile, string tcOption, object userState) {
+        public void PoaTransferaddAsync(string tcInstructionxmlfile, string tcOption, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -443,7 +443,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void InsertDebarredEntiryAsync(string tcFilename, string tcOptionName, object userState) {
+        public void InsertDebarredEntiryAsync(string tcFilename, string tcOptionName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;

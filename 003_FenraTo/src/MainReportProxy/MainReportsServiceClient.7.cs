@@ -63,11 +63,5 @@ namespace FenraTo.MainReportProxy {
         /// EventHandler pairing and any subscriber.
         /// </summary>
         public event System.EventHandler<getCashCankLOGregRefreshCompletedEventArgs> getCashCankLOGregRefreshCompleted;
-        
-        public event System.EventHandler<UpdateProcessCashbankLogCompletedEventArgs> UpdateProcessCashbankLogCompleted;
-        
-        public event System.EventHandler<getCashBankLOGReportCompletedEventArgs> getCashBankLOGReportCompleted;
-        
-        public event System.EventHandler<getJournalRegisterCompletedEventArgs> getJournalRegisterCompleted;
     }
 }

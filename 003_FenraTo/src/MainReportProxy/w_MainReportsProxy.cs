@@ -7,60 +7,12 @@ namespace FenraTo.MainReportProxy {
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.0.30319.33439")]
     [System.ServiceModel.ServiceContractAttribute(ConfigurationName="MainReportProxy.MainReportsService")]
-    public interface MainReportsService {
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getDailyTransactionDos", ReplyAction="http://tempuri.org/MainReportsService/getDailyTransactionDosResponse")]
-        Model.clsZipFile getDailyTransactionDos(out string p_OutputType, int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string tcExchBooktyp, string tcTrnsactionType, int tnFileType, int tncopies, string tcfilename, string OptionType, System.DateTime DtStartDate, System.DateTime DtEndDate);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/LDSave_DematPenToInProc", ReplyAction="http://tempuri.org/MainReportsService/LDSave_DematPenToInProcResponse")]
-        string LDSave_DematPenToInProc();
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getCashBankStatDetail", ReplyAction="http://tempuri.org/MainReportsService/getCashBankStatDetailResponse")]
-        Model.clsZipFile getCashBankStatDetail(string PreFinancialYear);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getCashBankStatRefresh", ReplyAction="http://tempuri.org/MainReportsService/getCashBankStatRefreshResponse")]
-        Model.clsZipFile getCashBankStatRefresh(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOpeningbalance, string OptionTyp, string PreFinancialYear);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getDosCBankStatement", ReplyAction="http://tempuri.org/MainReportsService/getDosCBankStatementResponse")]
-        Model.clsZipFile getDosCBankStatement(out string p_OutputType, string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOpeningbalance, string tcBankName, string OptionTyp, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getBankRecoClient", ReplyAction="http://tempuri.org/MainReportsService/getBankRecoClientResponse")]
-        Model.clsZipFile getBankRecoClient(string PreFinancialYear);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getBankreco", ReplyAction="http://tempuri.org/MainReportsService/getBankrecoResponse")]
-        Model.clsZipFile getBankreco(string tcBankcode, System.DateTime tdOpendate, int tnRecomade, string PreFinancialYear, int tnUsevaluedate);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getDosBankreco", ReplyAction="http://tempuri.org/MainReportsService/getDosBankrecoResponse")]
-        Model.clsZipFile getDosBankreco(out string p_OutputType, string tcBankcode, string tcBankName, System.DateTime tdOpendate, int tnRecomade, string tcfilename, int tncopies, int tnFileType, string tcFirmname, bool gcSetupDate, bool gcSetupTime, string PreFinancialYear);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getCashBankRegi", ReplyAction="http://tempuri.org/MainReportsService/getCashBankRegiResponse")]
-        Model.clsZipFile getCashBankRegi(int tnClientAngleselection, string OptionName, string PreFinancialYear);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getcashbankdetails", ReplyAction="http://tempuri.org/MainReportsService/getcashbankdetailsResponse")]
-        Model.clsZipFile getcashbankdetails(out string p_OutputType, string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string p_XmlFileName, string lcDosFileName, int tnCopies, string ctxtFileName, int tncopgReportoutput, string PreFinancialYear);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getcashbankDos", ReplyAction="http://tempuri.org/MainReportsService/getcashbankDosResponse")]
-        Model.clsZipFile getcashbankDos(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, string tcBranchcode, int tnProductcode, string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string tcCashbankName, int tncopgReportoutput, int tnEntireexchange, int tnEntirebranch, string TelnoFen, int tnEntFirm, string Firmname, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcproductDisp, string PreFinancialYear);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/UpdateProcessGrid", ReplyAction="http://tempuri.org/MainReportsService/UpdateProcessGridResponse")]
-        string UpdateProcessGrid(out string LcFileNamePath, System.Collections.Generic.List<Model.GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string ccboCbcode, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, bool RevDtEntDt, System.Collections.Generic.List<Model.getSeriesmaster> PickupSearies);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getDosBankrecoSummary", ReplyAction="http://tempuri.org/MainReportsService/getDosBankrecoSummaryResponse")]
-        Model.clsZipFile getDosBankrecoSummary(out string p_OutputType, System.DateTime tdRecouptodate, int tnRecomade, int tnFileType, int tncopies, string tcFirmname, string tcfilename, int tnDaytodaypledge, string tcCommodityfirmnumber, string PreFinancialYear, int tnMg13varfile);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getBankrecoSummaryDetails", ReplyAction="http://tempuri.org/MainReportsService/getBankrecoSummaryDetailsResponse")]
-        Model.clsZipFile getBankrecoSummaryDetails(out string cFileName1, out string cFilefinalsegregationalloc, Model.ModBankSumParamSC _Param);
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getCashBankLOGRegiDeatils", ReplyAction="http://tempuri.org/MainReportsService/getCashBankLOGRegiDeatilsResponse")]
-        Model.clsZipFile getCashBankLOGRegiDeatils();
-
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/MainReportsService/getCashCankLOGregRefresh", ReplyAction="http://tempuri.org/MainReportsService/getCashCankLOGregRefreshResponse")]
-        Model.clsZipFile getCashCankLOGregRefresh(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnAngleselection, string PreFinancialYear);
+    public partial interface MainReportsService {
     }
     
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService {
         
-        public void getDailyTransactionDosAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string tcExchBooktyp, string tcTrnsactionType, int tnFileType, int tncopies, string tcfilename, string OptionType, System.DateTime DtStartDate, System.DateTime DtEndDate, object userState) {
+        public void getDailyTransactionDosAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string tcExchBooktyp, string tcTrnsactionType, int tnFileType, int tncopies, string tcfilename, string OptionType, System.DateTime DtStartDate, System.DateTime DtEndDate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -84,7 +36,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void LDSave_DematPenToInProcAsync(object userState) {
+        public void LDSave_DematPenToInProcAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -107,7 +59,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
 
-        public void getCashBankStatDetailAsync(string PreFinancialYear, object userState) {
+        public void getCashBankStatDetailAsync(string PreFinancialYear, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -130,7 +82,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getCashBankStatRefreshAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOpeningbalance, string OptionTyp, string PreFinancialYear, object userState) {
+        public void getCashBankStatRefreshAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOpeningbalance, string OptionTyp, string PreFinancialYear, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -153,7 +105,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getDosCBankStatementAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOpeningbalance, string tcBankName, string OptionTyp, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState) {
+        public void getDosCBankStatementAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOpeningbalance, string tcBankName, string OptionTyp, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -177,7 +129,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getBankRecoClientAsync(string PreFinancialYear, object userState) {
+        public void getBankRecoClientAsync(string PreFinancialYear, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -200,7 +152,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getBankrecoAsync(string tcBankcode, System.DateTime tdOpendate, int tnRecomade, string PreFinancialYear, int tnUsevaluedate, object userState) {
+        public void getBankrecoAsync(string tcBankcode, System.DateTime tdOpendate, int tnRecomade, string PreFinancialYear, int tnUsevaluedate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -223,7 +175,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getDosBankrecoAsync(string tcBankcode, string tcBankName, System.DateTime tdOpendate, int tnRecomade, string tcfilename, int tncopies, int tnFileType, string tcFirmname, bool gcSetupDate, bool gcSetupTime, string PreFinancialYear, object userState) {
+        public void getDosBankrecoAsync(string tcBankcode, string tcBankName, System.DateTime tdOpendate, int tnRecomade, string tcfilename, int tncopies, int tnFileType, string tcFirmname, bool gcSetupDate, bool gcSetupTime, string PreFinancialYear, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -247,7 +199,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getCashBankRegiAsync(int tnClientAngleselection, string OptionName, string PreFinancialYear, object userState) {
+        public void getCashBankRegiAsync(int tnClientAngleselection, string OptionName, string PreFinancialYear, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -270,7 +222,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getcashbankdetailsAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string p_XmlFileName, string lcDosFileName, int tnCopies, string ctxtFileName, int tncopgReportoutput, string PreFinancialYear, object userState) {
+        public void getcashbankdetailsAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string p_XmlFileName, string lcDosFileName, int tnCopies, string ctxtFileName, int tncopgReportoutput, string PreFinancialYear, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -294,7 +246,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getcashbankDosAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, string tcBranchcode, int tnProductcode, string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string tcCashbankName, int tncopgReportoutput, int tnEntireexchange, int tnEntirebranch, string TelnoFen, int tnEntFirm, string Firmname, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcproductDisp, string PreFinancialYear, object userState) {
+        public void getcashbankDosAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, string tcBranchcode, int tnProductcode, string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string tcCashbankName, int tncopgReportoutput, int tnEntireexchange, int tnEntirebranch, string TelnoFen, int tnEntFirm, string Firmname, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcproductDisp, string PreFinancialYear, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -317,7 +269,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void UpdateProcessGridAsync(System.Collections.Generic.List<Model.GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string ccboCbcode, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, bool RevDtEntDt, System.Collections.Generic.List<Model.getSeriesmaster> PickupSearies, object userState) {
+        public void UpdateProcessGridAsync(System.Collections.Generic.List<Model.GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string ccboCbcode, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, bool RevDtEntDt, System.Collections.Generic.List<Model.getSeriesmaster> PickupSearies, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -341,7 +293,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getDosBankrecoSummaryAsync(System.DateTime tdRecouptodate, int tnRecomade, int tnFileType, int tncopies, string tcFirmname, string tcfilename, int tnDaytodaypledge, string tcCommodityfirmnumber, string PreFinancialYear, int tnMg13varfile, object userState) {
+        public void getDosBankrecoSummaryAsync(System.DateTime tdRecouptodate, int tnRecomade, int tnFileType, int tncopies, string tcFirmname, string tcfilename, int tnDaytodaypledge, string tcCommodityfirmnumber, string PreFinancialYear, int tnMg13varfile, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -365,7 +317,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getBankrecoSummaryDetailsAsync(Model.ModBankSumParamSC _Param, object userState) {
+        public void getBankrecoSummaryDetailsAsync(Model.ModBankSumParamSC _Param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -390,7 +342,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getCashBankLOGRegiDeatilsAsync(object userState) {
+        public void getCashBankLOGRegiDeatilsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;
@@ -413,7 +365,7 @@ namespace FenraTo.MainReportProxy {
             });
         }
         
-        public void getCashCankLOGregRefreshAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnAngleselection, string PreFinancialYear, object userState) {
+        public void getCashCankLOGregRefreshAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnAngleselection, string PreFinancialYear, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 MainReportsServiceClient client;
                 System.Exception _Exception = null;

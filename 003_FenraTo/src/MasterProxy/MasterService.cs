@@ -243,7 +243,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         /// <param name="tcClientCode">The client code for which to retrieve reference data</param>
         /// <param name="userState">User state object for tracking async operations</param>
-        public void getReferenceDetailsAsync(string tcClientCode, object userState)
+        public void getReferenceDetailsAsync(string tcClientCode, object userState = null)
         {
             // Execute the operation asynchronously on a background thread
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -294,7 +294,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         /// <param name="lcfilter">Search filter parameters for master data retrieval</param>
         /// <param name="userState">User state object for tracking async operations</param>
-        public void getSearchMasterDetailAsync(string lcfilter, object userState)
+        public void getSearchMasterDetailAsync(string lcfilter, object userState = null)
         {
             // Execute the search operation asynchronously on a background thread
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -349,7 +349,7 @@ namespace FenraTo.MasterProxy
         /// <param name="UserAction">Type of action to perform</param>
         /// <param name="IsInstitutionMaster">Flag indicating if this is an institutional master update</param>
         /// <param name="userState">User state object for tracking async operations</param>
-        public void ClientMasterUpdateAsync(string FileName, string UserAction, bool IsInstitutionMaster, object userState)
+        public void ClientMasterUpdateAsync(string FileName, string UserAction, bool IsInstitutionMaster, object userState = null)
         {
             // Execute the update operation asynchronously on a background thread
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -444,7 +444,7 @@ namespace FenraTo.MasterProxy
             getBrokCodeMasterAsync(RecordNo, null);
         }
 
-        public void getBrokCodeMasterAsync(int RecordNo, object userState)
+        public void getBrokCodeMasterAsync(int RecordNo, object userState = null)
         {
 
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -1197,7 +1197,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         /// <param name="_ChkCondition">Condition code for determining which master data to retrieve</param>
         /// <param name="userState">User state object for tracking async operations</param>
-        public void getMasterDetailsAsync(int _ChkCondition, object userState)
+        public void getMasterDetailsAsync(int _ChkCondition, object userState = null)
         {
             // Execute the master details retrieval asynchronously on a background thread
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -1249,7 +1249,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         /// <param name="cdpcode">DP code for which to retrieve beneficiary details</param>
         /// <param name="userState">User state object for tracking async operations</param>
-        public void getBenMasterDetailsAsync(string cdpcode, object userState)
+        public void getBenMasterDetailsAsync(string cdpcode, object userState = null)
         {
             // Execute the beneficiary master details retrieval asynchronously on a background thread
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -1301,7 +1301,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         /// <param name="cBranchcode">Branch code for which to retrieve remissier details</param>
         /// <param name="userState">User state object for tracking async operations</param>
-        public void getSubBrokerDetailsAsync(string cBranchcode, object userState)
+        public void getSubBrokerDetailsAsync(string cBranchcode, object userState = null)
         {
             // Execute the remissier 1 code retrieval asynchronously on a background thread
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -1355,7 +1355,7 @@ namespace FenraTo.MasterProxy
         /// <param name="cBranchcode">Branch code for grouping details</param>
         /// <param name="OptionName">Name of the grouping option to retrieve</param>
         /// <param name="userState">User state object for tracking async operations</param>
-        public void getGroupMasterDetailAsync(string cBranchcode, string OptionName, object userState)
+        public void getGroupMasterDetailAsync(string cBranchcode, string OptionName, object userState = null)
         {
             // Execute the grouping master details retrieval asynchronously on a background thread
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(() => {

@@ -123,22 +123,5 @@ namespace FenraTo.MasterProxy {
                 current = System.Threading.Interlocked.CompareExchange(ref handlerField, updated, previous);
             } while (current != previous);
         }
-        
-        /// <summary>
-        /// Lock-free remove with the same retry loop as the add path. Removing a handler that was
-        /// never added leaves the list unchanged, and the first exchange then succeeds at once.
-        /// </summary>
-        private static void RemoveCompletedHandler<TArgs>(ref System.EventHandler<TArgs> handlerField, System.EventHandler<TArgs> value) {
-            System.EventHandler<TArgs> current = handlerField;
-            System.EventHandler<TArgs> previous;
-            do {
-                previous = current;
-                // Delegate.Remove takes out only the last occurrence of the handler, so one that
-                // was added twice stays subscribed once. Removing the last handler leaves the
-                // field null.
-                System.EventHandler<TArgs> updated = (System.EventHandler<TArgs>)System.Delegate.Remove(previous, value);
-                current = System.Threading.Interlocked.CompareExchange(ref handlerField, updated, previous);
-            } while (current != previous);
-        }
     }
 }

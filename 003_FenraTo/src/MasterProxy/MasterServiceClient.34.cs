@@ -127,110 +127,12 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.UpdateDebarredEntityAsync(vDebarredEntity, useraction, userState));
         }
         
-        public void getDebarredAccCriteriaAsync(string searchCriteria, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.getDebarredAccCriteriaAsync(searchCriteria, userState));
-        }
-        
-        public void getClientsAsync(int RecordNumber, string strClientCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.getClientsAsync(RecordNumber, strClientCode, userState));
-        }
-        
-        public void getClientBankDetailsAsync(string strClientCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.getClientBankDetailsAsync(strClientCode, userState));
-        }
-        
-        /// <summary>
-        /// Both o and strGridRows are forwarded as they are. This method does not check whether
-        /// strGridRows is empty, and does not check it against o.
-        /// </summary>
-        public void UpdateClientBankDetailsAsync(global::Model.ClientBankDetails o, string strGridRows, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.UpdateClientBankDetailsAsync(o, strGridRows, userState));
-        }
-        
-        public void getBankMasterAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.getBankMasterAsync(userState));
-        }
-        
         /// <summary>
         /// tcOptiontype is passed exactly as given; nothing here compares it with a fixed set of
         /// values.
         /// </summary>
         public void GetDpMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetDpMasterAsync(vRecordnumber, AllRecords, tcOptiontype, userState));
-        }
-        
-        public void UpdateDpMasterAsync(global::Model.Paramaters.DpMasterParam vDpMaster, string useraction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.UpdateDpMasterAsync(vDpMaster, useraction, userState));
-        }
-        
-        public void getDpAccCriteriaAsync(string searchCriteria, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.getDpAccCriteriaAsync(searchCriteria, userState));
-        }
-        
-        public void GetDpLookupAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetDpLookupAsync(userState));
-        }
-        
-        public void GetInternalCodesAsync(string tcOptionName, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetInternalCodesAsync(tcOptionName, userState));
-        }
-        
-        /// <summary>
-        /// tnNoOfCopies is an int and goes through unchecked, so zero or a negative count reaches
-        /// the service as it stands.
-        /// </summary>
-        public void getDpDetailsAsync(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.getDpDetailsAsync(tcMainString, tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, userState));
-        }
-        
-        public void GetISINMasterDetailsAsync(string tcMainstring, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetISINMasterDetailsAsync(tcMainstring, userState));
-        }
-        
-        /// <summary>
-        /// The int selectors and flags (redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel,
-        /// tnFileType) are forwarded as raw numbers. This method enforces no combination among
-        /// them, so any rule about which may be set together lies outside this class.
-        /// </summary>
-        public void GetDosISINMasterAsync(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetDosISINMasterAsync(tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname, userState));
-        }
-        
-        public void GetcompanylisttblAsync(int tnAngleselection, string tcMainstring, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetcompanylisttblAsync(tnAngleselection, tcMainstring, userState));
-        }
-        
-        public void GetExProcISINMastAsync(global::Model.ISINMasterParam vGetProcISINMasterParam, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetExProcISINMastAsync(vGetProcISINMasterParam, UserAction, userState));
-        }
-        
-        public void getSlipBookMasterAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.getSlipBookMasterAsync(userState));
-        }
-        
-        /// <summary>
-        /// nchkentDepo and nchkentSliptype are raw ints and are not checked here, like the flags
-        /// above.
-        /// </summary>
-        public void GetDosSlipMasterAsync(string ccboDepository, string ccboDepositoryBooktype, string tcfilename, int tncopies, int tnFileType, int nchkentDepo, int nchkentSliptype, string tcFirmname, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetDosSlipMasterAsync(ccboDepository, ccboDepositoryBooktype, tcfilename, tncopies, tnFileType, nchkentDepo, nchkentSliptype, tcFirmname, userState));
-        }
-        
-        /// <summary>
-        /// This parameter type is written Model without the global:: prefix used elsewhere. Inside
-        /// namespace LDMain.MasterProxy, an LDMain.MasterProxy.Model or LDMain.Model would take
-        /// precedence over the top-level Model.
-        /// </summary>
-        public void GetExProcSlipBookMastAsync(Model.slipbookdetailsParam vGetProcSlipBookExeParm, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetExProcSlipBookMastAsync(vGetProcSlipBookExeParm, UserAction, userState));
-        }
-        
-        public void getVovSeriesMasterAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.getVovSeriesMasterAsync(userState));
-        }
-        
-        public void GetExProcVovSeriesMastAsync(Model.GetVoucharSeriesParam vGetProcVovSeriesMastExeParm, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetExProcVovSeriesMastAsync(vGetProcVovSeriesMastExeParm, UserAction, userState));
         }
         
         public void getClientlisttableAsync(string lcBankcode, object userState = null) {

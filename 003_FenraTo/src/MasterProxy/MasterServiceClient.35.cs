@@ -34,107 +34,6 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <summary>
-        /// No ordering is guaranteed against the read methods. A read started right after this may
-        /// not see the category change yet.
-        /// </summary>
-        public void ExProcCategoryMastAsync(Model.CategoryParam vGetProcCategoryParam, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.ExProcCategoryMast(vGetProcCategoryParam, UserAction)));
-        }
-
-        public void getInstrumentDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getInstrumentDetails()));
-        }
-
-        /// <summary>
-        /// The report parameters go to the service unchanged. No value, such as tncopies or
-        /// tnFileType, is checked on the client side.
-        /// </summary>
-        public void getDosInstMastAsync(string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getDosInstMast(tcfilename, tncopies, tnFileType, tcFirmname)));
-        }
-
-        public void ExProcInstrumentMastAsync(Model.InstrumentMaterParam vGetProcsInstruMastParam, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.ExProcInstrumentMast(vGetProcsInstruMastParam, UserAction)));
-        }
-
-        public void getNarrtionMasterDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getNarrtionMasterDetails()));
-        }
-
-        /// <summary>
-        /// OptionName travels as a third argument alongside UserAction. Keep the argument order the
-        /// same as the service contract.
-        /// </summary>
-        public void ExProcNarrtionMastAsync(Model.NarrationParam vGetProcsNarrationMastParam, string UserAction, string OptionName, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.ExProcNarrtionMast(vGetProcsNarrationMastParam, UserAction, OptionName)));
-        }
-
-        public void getDosNarrMastAsync(string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getDosNarrMast(tcfilename, tncopies, tnFileType, tcFirmname)));
-        }
-
-        public void getEmailButtonEnDeAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getEmailButtonEnDe()));
-        }
-
-        public void getEmailFaxAutomateAsync(string tcMainstringClient, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getEmailFaxAutomate(tcMainstringClient)));
-        }
-
-        /// <summary>
-        /// Both lists are captured by reference, not copied. Adding to or clearing either list
-        /// before the task runs changes what the service receives.
-        /// </summary>
-        public void ClientEmailFaxSaveAsync(System.Collections.Generic.List<Model.EmailFaxAutomateSC> loemailfaxupdate, System.Collections.Generic.List<Model.EmailreportlookupSC> loemailfaxinsert, bool saveupdate, string clientcode, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.ClientEmailFaxSave(loemailfaxupdate, loemailfaxinsert, saveupdate, clientcode, UserAction)));
-        }
-
-        /// <summary>
-        /// This has sixteen positional arguments, many of the same type, ending in strings and
-        /// ints. Swapping two neighbouring ints or strings still compiles but sends wrong values,
-        /// so keep the order the same as the contract.
-        /// </summary>
-        public void getEmailFaxAutomateGridAsync(string tcMainstring, bool DosReport, string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getEmailFaxAutomateGrid(tcMainstring, DosReport, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname)));
-        }
-
-        public void getOpeningBalDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getOpeningBalDetails()));
-        }
-
-        public void getOpeningBalancesAsync(string tcBranchcode, string tcExchangecode, string tcProductCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getOpeningBalances(tcBranchcode, tcExchangecode, tcProductCode)));
-        }
-
-        /// <summary>
-        /// The loOpBal string is passed as given. Its format is not checked here, and FinStartdate
-        /// is a string rather than a DateTime.
-        /// </summary>
-        public void OpningBalSaveAsync(string loOpBal, bool DrCREqual, string ccboBranch, string ccboExch, string CSEGMENTPERMITTED, string FinStartdate, int tnProductcode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.OpningBalSave(loOpBal, DrCREqual, ccboBranch, ccboExch, CSEGMENTPERMITTED, FinStartdate, tnProductcode)));
-        }
-
-        public void GetDosOpbalMasterAsync(string ccboExch, string ccboBranch, string tcfilename, int tncopies, int tnFileType, int nchkentExch, int nchkentBranch, string tcFirmname, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetDosOpbalMaster(ccboExch, ccboBranch, tcfilename, tncopies, tnFileType, nchkentExch, nchkentBranch, tcFirmname)));
-        }
-
-        public void getSqOffCtclTerminalDetailsAsync(string Optiontyp, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getSqOffCtclTerminalDetails(Optiontyp)));
-        }
-
-        public void ExProcSqOffTermMastAsync(Model.SqOffCtclTerminalParam vGetProcSqOffTermParam, string OptionTyp, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.ExProcSqOffTermMast(vGetProcSqOffTermParam, OptionTyp)));
-        }
-
-        /// <summary>
-        /// RecordNum is nullable, so a null reaches the service unchanged. How it combines with
-        /// AllRecords is up to the service.
-        /// </summary>
-        public void GetSetupParametersAsync(System.Nullable<int> RecordNum, bool AllRecords, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetSetupParameters(RecordNum, AllRecords)));
-        }
-
-        /// <summary>
         /// Every argument is positional and passed straight through. Many neighbouring parameters
         /// share a type, such as strings, DateTimes or ints, so a reordering compiles silently.
         /// Match it against the service contract on every edit.
@@ -153,63 +52,12 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getBankPledgeMaster(vRecordnumber, AllRecords, SearchRecord, lcPledgeCode)));
         }
 
-        public void SearchBankPledgeMasterAsync(string lcSearchstring, string lcSubString, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.SearchBankPledgeMaster(lcSearchstring, lcSubString)));
-        }
-
-        /// <summary>
-        /// tcOptionType chooses the operation on the service. tdClosureDt is a DateTime value, so
-        /// it can never be null; callers must supply a value even when no closure date applies.
-        /// </summary>
-        public void BankPledgeUpdateDeleteAsync(string tcOptionType, string tcPledgeCode, string tcPledgeName, double tnFunding, string tcAgreementNo, System.DateTime tdClosureDt, string tcDpCode, string tcDpId, int tnPreference, int tnExchange, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.BankPledgeUpdateDelete(tcOptionType, tcPledgeCode, tcPledgeName, tnFunding, tcAgreementNo, tdClosureDt, tcDpCode, tcDpId, tnPreference, tnExchange)));
-        }
-
-        public void getBankPledgeScripAsync(string tcPledgeeCode, int tnExchPledge, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getBankPledgeScrip(tcPledgeeCode, tnExchPledge)));
-        }
-
-        /// <summary>
-        /// tcXmlFile is sent as a string without being parsed or checked on the client side.
-        /// </summary>
-        public void BankPledgeScripSaveAsync(string tcXmlFile, string tcPledgeeCode, string tcPledgeeName, int tnExchPledge, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.BankPledgeScripSave(tcXmlFile, tcPledgeeCode, tcPledgeeName, tnExchPledge)));
-        }
-
         /// <summary>
         /// vRecordnumber may be null. The two flags and tcOptionType are forwarded without any
         /// check.
         /// </summary>
         public void GetBeneficiaryMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcBendpid, string lcBendpcode, string tcOptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetBeneficiaryMaster(vRecordnumber, AllRecords, SearchRecord, lcBendpid, lcBendpcode, tcOptionType)));
-        }
-
-        public void BeneficiaryMasterDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.BeneficiaryMasterDetails()));
-        }
-
-        /// <summary>
-        /// The parameter object is captured by reference, the same as in the other ExProc and
-        /// update calls.
-        /// </summary>
-        public void GetBeneficiaryDetailsAsync(Model.BeneficiaryMasterParam vBeneficiaryMasterParam, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetBeneficiaryDetails(vBeneficiaryMasterParam, UserAction)));
-        }
-
-        public void SearchBeneficiaryMasterAsync(string lcSearchstring, string lcSubString, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.SearchBeneficiaryMaster(lcSearchstring, lcSubString)));
-        }
-
-        public void getCTCLterminalDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getCTCLterminalDetails()));
-        }
-
-        public void ExProcCTCLterminalAsync(Model.CTCLterminalParam vGetProcCTCLtermParam, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.ExProcCTCLterminal(vGetProcCTCLtermParam, UserAction)));
-        }
-
-        public void GetDosCTCLTerminalAsync(string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetDosCTCLTerminal(tcfilename, tncopies, tnFileType, tcFirmname)));
         }
 
         public void getDirectClientMasterDetailsAsync(object userState = null) {

@@ -16,54 +16,10 @@ namespace FenraTo.MasterProxy {
             });
         }
         
-        public void getReferenceDetailsAsync(string tcClientCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).getReferenceDetails(tcClientCode);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void getSearchMasterDetailAsync(string lcfilter, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).getSearchMasterDetail(lcfilter);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void ClientMasterUpdateAsync(string FileName, string UserAction, bool IsInstitutionMaster, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).ClientMasterUpdate(FileName, UserAction, IsInstitutionMaster);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
         public void getKRADetailsIAsync(int RecordNo, string Clientcode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 try {
                     ((FenraTo.MasterProxy.MasterService)(this)).getKRADetailsI(RecordNo, Clientcode);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void getBrokCodeMasterAsync(int RecordNo, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).getBrokCodeMaster(RecordNo);
                 }
                 catch (System.Exception e) {
                     this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
@@ -207,50 +163,6 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 try {
                     ((FenraTo.MasterProxy.MasterService)(this)).getSegmentProductDetails(RecordNo, Clientcode);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void getMasterDetailsAsync(int _ChkCondition, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).getMasterDetails(_ChkCondition);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void getBenMasterDetailsAsync(string cdpcode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).getBenMasterDetails(cdpcode);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void getSubBrokerDetailsAsync(string cBranchcode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).getSubBrokerDetails(cBranchcode);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void getGroupMasterDetailAsync(string cBranchcode, string OptionName, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).getGroupMasterDetail(cBranchcode, OptionName);
                 }
                 catch (System.Exception e) {
                     this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
@@ -713,83 +625,6 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 try {
                     ((FenraTo.MasterProxy.MasterService)(this)).getScripexbooktype(tcScripcode);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void getScripCodedetailsAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).getScripCodedetails(vRecordnumber, AllRecords, tcOptionType);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void ScripSearchAsync(string tcmainstring, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).ScripSearch(tcmainstring);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void ScripexbooktypeaddAsync(string tcScripcode, string tcScripxmlfile, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).Scripexbooktypeadd(tcScripcode, tcScripxmlfile);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void getReciptExsitingDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).getReciptExsitingDetails();
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void InsertUpdateReceiptAsync(string tcCode, string tcDesc, int tnreprocess, int tnhoreprocess, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).InsertUpdateReceipt(tcCode, tcDesc, tnreprocess, tnhoreprocess, UserAction);
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void getExchangesBranchAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).getExchangesBranch();
-                }
-                catch (System.Exception e) {
-                    this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));
-                }
-            });
-        }
-        
-        public void SetBeneFiciaryIDMapAsync(string ExchangeCode, string BranchCode, string DPID, string DPCODE, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    ((FenraTo.MasterProxy.MasterService)(this)).SetBeneFiciaryIDMap(ExchangeCode, BranchCode, DPID, DPCODE);
                 }
                 catch (System.Exception e) {
                     this.InvokeAsyncCompletedEvent(new System.ComponentModel.AsyncCompletedEventArgs(e, false, userState));

@@ -9,7 +9,7 @@ namespace FenraTo.MasterProxy {
         /// the calling thread, so this call blocks until the back end returns. Only the completion
         /// event is deferred.
         /// </summary>
-        public void AuditBranchMasterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, int tnSelectioncriteria, object userState) {
+        public void AuditBranchMasterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, int tnSelectioncriteria, object userState = null) {
             // DelMethod is a single shared field, so each call overwrites the previous delegate.
             // It is invoked right after being set and is not kept for reuse.
             this.DelMethod = delegate {
@@ -56,7 +56,7 @@ namespace FenraTo.MasterProxy {
         /// bllBeneficiaryPOAStock, remotely through getProductMaster. Results and errors arrive
         /// through getProductMasterCompleted.
         /// </summary>
-        public void getProductMasterAsync(string tcOptionType, object userState) {
+        public void getProductMasterAsync(string tcOptionType, object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -91,7 +91,7 @@ namespace FenraTo.MasterProxy {
         /// Fetches exchange details with no filter. The same capture-then-dispatch pattern reports
         /// success or the caught exception.
         /// </summary>
-        public void getExchangeDetailsAsync( object userState) {
+        public void getExchangeDetailsAsync( object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -122,7 +122,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Looks up clients matching the code and option name.
         /// </summary>
-        public void getClientDetialsAsync( string ClientCode , string lcOptionName , object userState) {
+        public void getClientDetialsAsync( string ClientCode , string lcOptionName , object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -160,7 +160,7 @@ namespace FenraTo.MasterProxy {
          /// Inserts a terminal record. The string result from the back end is passed through
          /// unchanged in InsertTerminalCompletedEventArgs, and stays null if an exception occurred.
          /// </summary>
-         public void InsertTerminalAsync(Model.TerminalEntity o , object userState) {
+         public void InsertTerminalAsync(Model.TerminalEntity o , object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 string mResult=null;
@@ -194,7 +194,7 @@ namespace FenraTo.MasterProxy {
         /// Updates a terminal record. The outcome is reported as a string through
         /// UpdateTerminalCompleted.
         /// </summary>
-        public void UpdateTerminalAsync(Model.TerminalEntity o , object userState) {
+        public void UpdateTerminalAsync(Model.TerminalEntity o , object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 string mResult=null;
@@ -226,7 +226,7 @@ namespace FenraTo.MasterProxy {
         /// Deletes a terminal record. The outcome is reported as a string through
         /// DeleteTerminalCompleted.
         /// </summary>
-        public void DeleteTerminalAsync(Model.TerminalEntity o , object userState) {
+        public void DeleteTerminalAsync(Model.TerminalEntity o , object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 string mResult=null;
@@ -258,7 +258,7 @@ namespace FenraTo.MasterProxy {
          /// <summary>
          /// Retrieves client names tied to the given terminal entity.
          /// </summary>
-         public void getClientNamesAsync(Model.TerminalEntity o , object userState) {
+         public void getClientNamesAsync(Model.TerminalEntity o , object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -292,7 +292,7 @@ namespace FenraTo.MasterProxy {
         /// Fetches terminal account rows for the given condition string, which is handed to the
         /// back end as is.
         /// </summary>
-        public void getTerminalAccCriteriaAsync(string strCondition , object userState) {
+        public void getTerminalAccCriteriaAsync(string strCondition , object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -324,7 +324,7 @@ namespace FenraTo.MasterProxy {
    /// Loads one page or all terminal records and returns three values: the data, the total count
    /// and the role button list. The event arguments depend on that order.
    /// </summary>
-   public void getTerminalDetailsAsync(System.Nullable<int> vRecordnumber , bool AllRecords , object userState) {
+   public void getTerminalDetailsAsync(System.Nullable<int> vRecordnumber , bool AllRecords , object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj; Model.clsZipFile mResult=null; 
                 // Starts at zero, so a failed call reports a count of 0 alongside the error.
@@ -369,7 +369,7 @@ namespace FenraTo.MasterProxy {
         /// Search-window query. Locally it maps to getSearchWindow and remotely to
         /// getClientDataForSearch, both fed the same filter text.
         /// </summary>
-        public void getClientDataForSearchAsync(string strFilterCriteria , object userState) {
+        public void getClientDataForSearchAsync(string strFilterCriteria , object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -402,7 +402,7 @@ namespace FenraTo.MasterProxy {
         /// Loads the full terminal list. Locally this is the parameterless getTerminalDetails
         /// overload, not the paged one.
         /// </summary>
-        public void getWholeTerminalListAsync( object userState) {
+        public void getWholeTerminalListAsync( object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -434,7 +434,7 @@ namespace FenraTo.MasterProxy {
         /// Produces the terminal output file for the given name, output type, copy count, company
         /// and exchange. The arguments are passed in the same order on both paths.
         /// </summary>
-        public void getTerminalDosFileAsync(string ctxtFilename , string p_OutputType , int tnCopies , string telnoFen , string strExchange , object userState) {
+        public void getTerminalDosFileAsync(string ctxtFilename , string p_OutputType , int tnCopies , string telnoFen , string strExchange , object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -465,7 +465,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Lists clients eligible for deletion. It takes no filter beyond the current user context.
         /// </summary>
-        public void getClientsForDeletionAsync(object userState) {
+        public void getClientsForDeletionAsync(object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -498,7 +498,7 @@ namespace FenraTo.MasterProxy {
         /// Pledgee equivalent of the terminal paging load. It reports the data, the record count
         /// and the role buttons in that order.
         /// </summary>
-        public void getPledgeeMasterAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcCalledFor, object userState) {
+        public void getPledgeeMasterAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcCalledFor, object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj; Model.clsZipFile mResult=null;
                 // Stays 0 when the load throws.
@@ -537,7 +537,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Builds the pledgee output file.
         /// </summary>
-        public void getPledgeeDosFileAsync(string tcOutputFileName , int tnNoOfCopies , string tcCompnayName , string tcAction , object userState) {
+        public void getPledgeeDosFileAsync(string tcOutputFileName , int tnNoOfCopies , string tcCompnayName , string tcAction , object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -571,7 +571,7 @@ namespace FenraTo.MasterProxy {
         /// Sends pledgee parameters together with the requested user action. The returned string is
         /// passed through unchanged.
         /// </summary>
-        public void GetPledgeeDetailsAsync(Model.SCGetPledgeeMaster vPledgeeParam, string UserAction, object userState) {
+        public void GetPledgeeDetailsAsync(Model.SCGetPledgeeMaster vPledgeeParam, string UserAction, object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 string mResult=null;
@@ -604,7 +604,7 @@ namespace FenraTo.MasterProxy {
         /// Loads derivative margin rows by page or in full. The first result is the data, the
         /// second is the count and the third is the role buttons.
         /// </summary>
-        public void GetDerivativeMVMMarginLoadAsync(System.Nullable<int> RecordNum, bool AllRecords, string OptionName, string tcOptionType, object userState) {
+        public void GetDerivativeMVMMarginLoadAsync(System.Nullable<int> RecordNum, bool AllRecords, string OptionName, string tcOptionType, object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj; Model.clsZipFile mResult=null;
                 // Reported as 0 when the load throws.
@@ -645,7 +645,7 @@ namespace FenraTo.MasterProxy {
         /// expiry and ctxtASMmar, applied according to UserAction. All twelve values go in the same
         /// order on both paths.
         /// </summary>
-        public void SetDerivativeMVMMarginOprAsync(string exchange, string securitycode, System.DateTime appdate, double margin, double AdditionalLong, double AdditionalShort, double SpecialLong, double SpecialShort, System.DateTime ExpiryDate, double ctxtASMmar, string OptionName, string UserAction, object userState) {
+        public void SetDerivativeMVMMarginOprAsync(string exchange, string securitycode, System.DateTime appdate, double margin, double AdditionalLong, double AdditionalShort, double SpecialLong, double SpecialShort, System.DateTime ExpiryDate, double ctxtASMmar, string OptionName, string UserAction, object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 string mResult=null;
@@ -675,7 +675,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Company name lookup driven by the search filter.
         /// </summary>
-        public void getTelnoFenAsync(string SearchFilter, object userState) {
+        public void getTelnoFenAsync(string SearchFilter, object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;
@@ -707,7 +707,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Builds the margin output file.
         /// </summary>
-        public void getMVMDosFileAsync(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState) {
+        public void getMVMDosFileAsync(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState = null) {
             this.DelMethod = delegate {
                 MasterServiceClient obj;
                 Model.clsZipFile mResult=null;

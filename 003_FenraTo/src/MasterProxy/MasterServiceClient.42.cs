@@ -5,7 +5,7 @@ namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraTo.MasterProxy.MasterService>, FenraTo.MasterProxy.MasterService {
         
         /// <remarks/>
-        public void getRiskProfileDosFileAsync(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState) {
+        public void getRiskProfileDosFileAsync(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState = null) {
             #region MyRegion
             // The whole call is queued on the WPF dispatcher, so the business-layer or service
             // call runs on the UI thread once the dispatcher reaches it. The caller returns at
@@ -55,7 +55,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void SetRiskProfileAsync(int RiskProfileCode, double BHairCutlevel1, double BHairCutlevel2, double BHairCutlevel3, double AHairCutlevel1, double AHairCutlevel2, double AHairCutlevel3, string UserAction, object userState) {
+        public void SetRiskProfileAsync(int RiskProfileCode, double BHairCutlevel1, double BHairCutlevel2, double BHairCutlevel3, double AHairCutlevel1, double AHairCutlevel2, double AHairCutlevel3, string UserAction, object userState = null) {
             #region MyRegion
             // Same dispatcher pattern as the other calls here: do the work, capture any exception,
             // then raise SetRiskProfileCompleted from a second queued item.
@@ -91,7 +91,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void GetbllChqBookLoadAsync(System.Nullable<int> RecordNum, bool AllRecords, object userState) {
+        public void GetbllChqBookLoadAsync(System.Nullable<int> RecordNum, bool AllRecords, object userState = null) {
             #region MyRegion
             // Loads cheque book records along with a record count and the role button list. The
             // count and the list go out in the completed event alongside the result.
@@ -134,7 +134,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void getBankNameAsync(object userState) {
+        public void getBankNameAsync(object userState = null) {
             #region MyRegion
             // Fetches the bank name data with no input apart from the current user on the two-tier
             // path.
@@ -167,7 +167,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void GetChqBookDetailsAsync(Model.GetChequeBookMaster param, string UserAction, object userState) {
+        public void GetChqBookDetailsAsync(Model.GetChequeBookMaster param, string UserAction, object userState = null) {
             #region MyRegion
             // Sends a cheque book parameter object with a user action and returns the outcome as a
             // string.
@@ -200,7 +200,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void getWholeChequeBookAsync(string tcOptionType, object userState) {
+        public void getWholeChequeBookAsync(string tcOptionType, object userState = null) {
             #region MyRegion
             // tcOptionType goes through unchanged on both paths. The business-layer method for
             // this call has a different name from the service method.
@@ -233,7 +233,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void getBankListTableSearchAsync(string str2, object userState) {
+        public void getBankListTableSearchAsync(string str2, object userState = null) {
             #region MyRegion
             // str2 is the search text, passed straight through to either path.
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() =>
@@ -300,7 +300,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void CheckSwBehaviourRoleAsync(object userState) {
+        public void CheckSwBehaviourRoleAsync(object userState = null) {
             #region MyRegion
             // Checks the software behaviour role. It returns a string result and fills the shared
             // RoleButton member, which is sent in the event after the result.
@@ -336,7 +336,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void GetSotwareBehaviourAsync(System.Nullable<int> RecordNum, bool AllRecords, object userState) {
+        public void GetSotwareBehaviourAsync(System.Nullable<int> RecordNum, bool AllRecords, object userState = null) {
             #region MyRegion
             // The paged load takes the same record number and all-records arguments as the cheque
             // book load, but returns no role list.
@@ -370,7 +370,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void SetSoftwareBehaviourAsync(int PanCompulsory, int ThirdPartyCheque, int CheckDuplicateReceiptCheque, int CurrencyMinimum, int DerivativesMinimum, double IncDecMarketRate, double IncDecBrokerage, double IncDecNetrate, int HtmlPassword, int TurnBrokMinimum, int UsePanAsPassword, int InstitutionRateUpdate, int DisAllowCashInstrate, int DisAllowFoInstrate, int FlashZeroBrokerage, int BseAutoCustodian, int RunTurnForInstitution, int ClientExternalInterface, int RestrictAcctAccess, int ChkMakerReceiptAtho, int ChkMakerPaymentAtho, int StateStampCharges, int GraceOnRunning, double MaxBrokAllowed, int CheckerAllowDelete, int DratLeastAvg, double ProMarkUp, int IncludeBF, int PanConfirmation, int InclGlobBrok, int FoAllowNegative, int GenerateClientCode, string FinanceDrColorIndicator, string FinanceCrColorIndicator, int PanCategoryWise, int PrintReceiptVoucher, int PrintPaymentVoucher, int PrintJournalVoucher, int ChkMakerJournalAtho, int ExchangeLogoOptional, int GenerateFamilyCode, string HostName, string LoginUser, string LoginPassword, int PortNumber, int SplitSpanMVM, int IgnorePostingOfCharges, int IgnoreFirmName, int KycNumberOfDays, int CCMCheckerMaker, int DaysBeforeValidity, int RunSepForMut, string SMTPServer, string SMTPLoginName, string SMTPLoginPassword, int SMTPPortNumber, double UnrealizedCredit, int ContractAutoSequenceNumber, int UseInLDFTPTransfer, double GlobalBenToPoolChg, double OFFMarketChg, double IntSettleChg, string PANVerifAddr, int GlobalProductCharge, int Jvsegment, int nAllowOtherIncomeinmis, string HostName1, string LoginUser1, string LoginPassword1, int PortNumber1, int nTplus2ageing, double nTdspercentage, System.DateTime dClientValidCutoffdate, int nCclposting, int nSPLCLICustodian, string Cqrcodeprovider, int nMultiDPOTP, int NMFSTTDISPLAY, int NGLOBALSUBPOSTING, int NRUNLOTFORINSTITUTION, object userState) {
+        public void SetSoftwareBehaviourAsync(int PanCompulsory, int ThirdPartyCheque, int CheckDuplicateReceiptCheque, int CurrencyMinimum, int DerivativesMinimum, double IncDecMarketRate, double IncDecBrokerage, double IncDecNetrate, int HtmlPassword, int TurnBrokMinimum, int UsePanAsPassword, int InstitutionRateUpdate, int DisAllowCashInstrate, int DisAllowFoInstrate, int FlashZeroBrokerage, int BseAutoCustodian, int RunTurnForInstitution, int ClientExternalInterface, int RestrictAcctAccess, int ChkMakerReceiptAtho, int ChkMakerPaymentAtho, int StateStampCharges, int GraceOnRunning, double MaxBrokAllowed, int CheckerAllowDelete, int DratLeastAvg, double ProMarkUp, int IncludeBF, int PanConfirmation, int InclGlobBrok, int FoAllowNegative, int GenerateClientCode, string FinanceDrColorIndicator, string FinanceCrColorIndicator, int PanCategoryWise, int PrintReceiptVoucher, int PrintPaymentVoucher, int PrintJournalVoucher, int ChkMakerJournalAtho, int ExchangeLogoOptional, int GenerateFamilyCode, string HostName, string LoginUser, string LoginPassword, int PortNumber, int SplitSpanMVM, int IgnorePostingOfCharges, int IgnoreFirmName, int KycNumberOfDays, int CCMCheckerMaker, int DaysBeforeValidity, int RunSepForMut, string SMTPServer, string SMTPLoginName, string SMTPLoginPassword, int SMTPPortNumber, double UnrealizedCredit, int ContractAutoSequenceNumber, int UseInLDFTPTransfer, double GlobalBenToPoolChg, double OFFMarketChg, double IntSettleChg, string PANVerifAddr, int GlobalProductCharge, int Jvsegment, int nAllowOtherIncomeinmis, string HostName1, string LoginUser1, string LoginPassword1, int PortNumber1, int nTplus2ageing, double nTdspercentage, System.DateTime dClientValidCutoffdate, int nCclposting, int nSPLCLICustodian, string Cqrcodeprovider, int nMultiDPOTP, int NMFSTTDISPLAY, int NGLOBALSUBPOSTING, int NRUNLOTFORINSTITUTION, object userState = null) {
             #region MyRegion
             // Saves every software behaviour setting in one call. Both paths take the same long
             // positional list. Many neighbouring parameters share a type (int, double, string), so
@@ -411,7 +411,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void getExchangeSecurityCodeAsync(object userState) {
+        public void getExchangeSecurityCodeAsync(object userState = null) {
             #region MyRegion
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() =>
             {
@@ -442,7 +442,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void SetDerivativeMarketOprAsync(string icinternalcode, string icscripname, string icscripcode, string icdemat, string icinstrutype, int inmultiplier, System.DateTime idexpirydate, int infoperiod, string iccashsearchcode, int inbaseunit, string icunitofmeasurement, string icunitoftrading, long intradeablelot, double inpricenumerator, double inpricedenominator, double inGeneralnumerator, double inGeneraldenominator, string icBloombergcode, string icCusipcode, string icSeedolcode, string icReuterscode, int inCommodityT2T, string icExcludeSTT, string icExchstockdetail, int inRssFee, int inagricommodity, string icnowcommoditygroup, int inphysical, string icshortscripname, string icexchangetoken, string icclearingcode, string UserAction, object userState) {
+        public void SetDerivativeMarketOprAsync(string icinternalcode, string icscripname, string icscripcode, string icdemat, string icinstrutype, int inmultiplier, System.DateTime idexpirydate, int infoperiod, string iccashsearchcode, int inbaseunit, string icunitofmeasurement, string icunitoftrading, long intradeablelot, double inpricenumerator, double inpricedenominator, double inGeneralnumerator, double inGeneraldenominator, string icBloombergcode, string icCusipcode, string icSeedolcode, string icReuterscode, int inCommodityT2T, string icExcludeSTT, string icExchstockdetail, int inRssFee, int inagricommodity, string icnowcommoditygroup, int inphysical, string icshortscripname, string icexchangetoken, string icclearingcode, string UserAction, object userState = null) {
             #region MyRegion
             // Saves one derivatives scrip. The two ratio pairs, price and general, are each passed
             // as numerator then denominator.
@@ -478,7 +478,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void SearchDerivativeMarketAsync(string lcSearchstring, string lcSubString, object userState) {
+        public void SearchDerivativeMarketAsync(string lcSearchstring, string lcSubString, object userState = null) {
             #region MyRegion
             // Passes both search strings through unchanged. The meaning of each is left to the
             // target method.
@@ -511,7 +511,7 @@ namespace FenraTo.MasterProxy {
         }
         
         /// <remarks/>
-        public void GetBrowseExchangeDetailsAsync(string code, object userState) {
+        public void GetBrowseExchangeDetailsAsync(string code, object userState = null) {
             #region MyRegion
             // The business-layer method is FillBrowseDetailsExchanges, while the service exposes
             // GetBrowseExchangeDetails. Both take just the code.

@@ -76,13 +76,6 @@ namespace FenraTo.MasterProxy
             });
         
         }
-
-        /// <summary>
-        /// The explicit interface event has empty accessors, so subscribing through a MasterService
-        /// reference does nothing. Completion is raised only through the class's own
-        /// getDerivativeDosFileCompleted event, which handlers must attach to.
-        /// </summary>
-        event EventHandler<getDerivativeDosFileCompletedEventArgs> MasterService.getDerivativeDosFileCompleted { add { } remove { } }
         
         #endregion getDerivativeDosFile
 		
@@ -124,12 +117,6 @@ namespace FenraTo.MasterProxy
             });
         }
 
-        /// <summary>
-        /// Handlers attached through the MasterService interface are dropped here, because add and
-        /// remove are empty. Attach to the class member instead.
-        /// </summary>
-        event EventHandler<getDerivativeSearchCompletedEventArgs> MasterService.getDerivativeSearchCompleted { add { } remove { } }
-
         #endregion getDerivativeSearchCompleted
 		
 		#region GetInstrumentCompleted
@@ -169,11 +156,6 @@ namespace FenraTo.MasterProxy
             });
         }
 
-        /// <summary>
-        /// Empty accessors mean an interface subscription is silently ignored.
-        /// </summary>
-        event EventHandler<getInstrumentCompletedEventArgs> MasterService.getInstrumentCompleted { add { } remove { } }
-
         #endregion GetInstrumentCompleted
 
 		#region getBankSearchCompleted
@@ -211,11 +193,6 @@ namespace FenraTo.MasterProxy
 
             });
         }
-
-        /// <summary>
-        /// Empty accessors mean an interface subscription is silently ignored.
-        /// </summary>
-        event EventHandler<getBankSearchCompletedEventArgs> MasterService.getBankSearchCompleted { add { } remove { } }
 
         #endregion getBankSearchCompleted
 		
@@ -261,11 +238,6 @@ namespace FenraTo.MasterProxy
             });
         }
 
-        /// <summary>
-        /// Empty accessors mean an interface subscription is silently ignored.
-        /// </summary>
-        event EventHandler<GetBankMasterLoadCompletedEventArgs> MasterService.GetBankMasterLoadCompleted { add { } remove { } }
-
         #endregion GetBankMasterLoadCompleted
 
 		#region SetBankMasterCompleted
@@ -309,8 +281,6 @@ namespace FenraTo.MasterProxy
             });
         }
 
-        event EventHandler<SetBankMasterCompletedEventArgs> MasterService.SetBankMasterCompleted { add { } remove { } }
-
         #endregion SetBankMasterCompleted
 
 		#region GetRTGSBankMasterCompleted
@@ -352,11 +322,6 @@ namespace FenraTo.MasterProxy
             });
         }
 
-        /// <summary>
-        /// Empty accessors mean an interface subscription is silently ignored.
-        /// </summary>
-        event EventHandler<GetRTGSBankMasterCompletedEventArgs> MasterService.GetRTGSBankMasterCompleted { add { } remove { } }
-
         #endregion GetRTGSBankMasterCompleted
 
 		#region SetRTGSBankMasterCompleted
@@ -394,8 +359,6 @@ namespace FenraTo.MasterProxy
 
             });
         }
-
-        event EventHandler<SetRTGSBankMasterCompletedEventArgs> MasterService.SetRTGSBankMasterCompleted { add { } remove { } }
 
         #endregion SetRTGSBankMasterCompleted
         		
@@ -449,8 +412,6 @@ namespace FenraTo.MasterProxy
             });
         
         }
-
-        event EventHandler<getRTGSBankDosFileCompletedEventArgs> MasterService.getRTGSBankDosFileCompleted { add { } remove { } }
         
         #endregion getRTGSBankDosFile
 		
@@ -492,8 +453,6 @@ namespace FenraTo.MasterProxy
             });
         }
 
-        event EventHandler<getRTGSBankSearchCompletedEventArgs> MasterService.getRTGSBankSearchCompleted { add { } remove { } }
-
         #endregion getRTGSBankSearchCompleted
 		
 		#region GetPaymentDeterminationCompleted
@@ -533,8 +492,6 @@ namespace FenraTo.MasterProxy
 
             });
         }
-
-        event EventHandler<GetPaymentDeterminationCompletedEventArgs> MasterService.GetPaymentDeterminationCompleted { add { } remove { } }
 
         #endregion GetPaymentDeterminationCompleted
 
@@ -579,8 +536,6 @@ namespace FenraTo.MasterProxy
 
             });
         }
-
-        event EventHandler<SetPaymentDeterminationCompletedEventArgs> MasterService.SetPaymentDeterminationCompleted { add { } remove { } }
 
         #endregion SetPaymentDeterminationCompleted
         		
@@ -632,8 +587,6 @@ namespace FenraTo.MasterProxy
             });
         
         }
-
-        event EventHandler<getPaymentDosFileCompletedEventArgs> MasterService.getPaymentDosFileCompleted { add { } remove { } }
         
         #endregion getPaymentDosFile
 		
@@ -672,8 +625,6 @@ namespace FenraTo.MasterProxy
 
             });
         }
-
-        event EventHandler<getPaymentSearchCompletedEventArgs> MasterService.getPaymentSearchCompleted { add { } remove { } }
 
         #endregion getPaymentSearchCompleted
 		
@@ -715,8 +666,6 @@ namespace FenraTo.MasterProxy
             });
         }
 
-        event EventHandler<GetInvestorGroupCompletedEventArgs> MasterService.GetInvestorGroupCompleted { add { } remove { } }
-
         #endregion GetInvestorGroupCompleted
 		
 		#region SetInvestorGroupCompleted
@@ -754,8 +703,6 @@ namespace FenraTo.MasterProxy
 
             });
         }
-
-        event EventHandler<SetInvestorGroupCompletedEventArgs> MasterService.SetInvestorGroupCompleted { add { } remove { } }
 
         #endregion SetInvestorGroupCompleted
         		
@@ -806,8 +753,6 @@ namespace FenraTo.MasterProxy
             });
         
         }
-
-        event EventHandler<getInvestorDosFileCompletedEventArgs> MasterService.getInvestorDosFileCompleted { add { } remove { } }
         
         #endregion getInvestorDosFile
 
@@ -851,8 +796,6 @@ namespace FenraTo.MasterProxy
 
             });
         }
-
-        event EventHandler<GetExcWiseSetupParamCompletedEventArgs> MasterService.GetExcWiseSetupParamCompleted { add { } remove { } }
 
         #endregion GetExcWiseSetupParamCompleted
     }

@@ -11,48 +11,6 @@ namespace FenraTo.MasterProxy
             this.UpdateDebarredAsync(strGridRows, vDebarredEntity, null);
         }
 
-        public event UpdateDebarredEntityCompletedEventHandler UpdateDebarredEntityCompleted;
-
-        public event getDebarredAccCriteriaCompletedEventHandler getDebarredAccCriteriaCompleted;
-
-        public event getClientsCompletedEventHandler getClientsCompleted;
-
-        public event getClientBankDetailsCompletedEventHandler getClientBankDetailsCompleted;
-
-        public event UpdateClientBankDetailsCompletedEventHandler UpdateClientBankDetailsCompleted;
-
-        public event getBankMasterCompletedEventHandler getBankMasterCompleted;
-
-        public event GetDpMasterCompletedEventHandler GetDpMasterCompleted;
-
-        public event UpdateDpMasterCompletedEventHandler UpdateDpMasterCompleted;
-
-        public event getDpAccCriteriaCompletedEventHandler getDpAccCriteriaCompleted;
-
-        public event GetDpLookupCompletedEventHandler GetDpLookupCompleted;
-
-        public event GetInternalCodesCompletedEventHandler GetInternalCodesCompleted;
-
-        public event getDpDetailsCompletedEventHandler getDpDetailsCompleted;
-
-        public event GetISINMasterDetailsCompletedEventHandler GetISINMasterDetailsCompleted;
-
-        public event GetDosISINMasterCompletedEventHandler GetDosISINMasterCompleted;
-
-        public event GetcompanylisttblCompletedEventHandler GetcompanylisttblCompleted;
-
-        public event GetExProcISINMastCompletedEventHandler GetExProcISINMastCompleted;
-
-        public event getSlipBookMasterCompletedEventHandler getSlipBookMasterCompleted;
-
-        public event GetDosSlipMasterCompletedEventHandler GetDosSlipMasterCompleted;
-
-        public event GetExProcSlipBookMastCompletedEventHandler GetExProcSlipBookMastCompleted;
-
-        public event getVovSeriesMasterCompletedEventHandler getVovSeriesMasterCompleted;
-
-        public event GetExProcVovSeriesMastCompletedEventHandler GetExProcVovSeriesMastCompleted;
-
         /// <summary>
         /// Runs the update on a thread-pool task and returns at once. The completed event is the
         /// only way to learn the result or the failure, because every exception is caught and
@@ -114,7 +72,7 @@ namespace FenraTo.MasterProxy
         /// returned nothing, and handlers should treat that as an empty result.
         /// </summary>
         public void getDebarredAccCriteriaAsync(string searchCriteria,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -158,7 +116,7 @@ namespace FenraTo.MasterProxy
         /// or the length breaks the typed accessors.
         /// </summary>
         public void getClientsAsync(int RecordNumber, string strClientCode,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -212,7 +170,7 @@ namespace FenraTo.MasterProxy
         }
 
         public void getClientBankDetailsAsync(string strClientCode,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -255,7 +213,7 @@ namespace FenraTo.MasterProxy
         /// is whatever the lower layer reports, and it is null when an exception occurred.
         /// </summary>
         public void UpdateClientBankDetailsAsync(Model.ClientBankDetails o, string strGridRows,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -298,7 +256,7 @@ namespace FenraTo.MasterProxy
         /// (getBankNames) differs from the remote one (getBankMaster), but both must return the
         /// same data.
         /// </summary>
-        public void getBankMasterAsync(object userState)
+        public void getBankMasterAsync(object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -393,7 +351,7 @@ namespace FenraTo.MasterProxy
         /// or the service decides what the action means.
         /// </summary>
         public void UpdateDpMasterAsync(Model.Paramaters.DpMasterParam vDpMaster, string useraction,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -432,7 +390,7 @@ namespace FenraTo.MasterProxy
         }
 
         public void getDpAccCriteriaAsync(string searchCriteria,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -474,7 +432,7 @@ namespace FenraTo.MasterProxy
         /// Fetches lookup data with no input. The TwoTier method name is GetDpLookupDetails and the
         /// remote one is GetDpLookup.
         /// </summary>
-        public void GetDpLookupAsync(object userState)
+        public void GetDpLookupAsync(object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -517,7 +475,7 @@ namespace FenraTo.MasterProxy
         /// singular GetInternalCode.
         /// </summary>
         public void GetInternalCodesAsync(string tcOptionName,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -560,7 +518,7 @@ namespace FenraTo.MasterProxy
         /// for the lower layer to produce its output. No arguments are checked here.
         /// </summary>
         public void getDpDetailsAsync(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -603,7 +561,7 @@ namespace FenraTo.MasterProxy
         /// shares the RoleButton members with the other calls on this instance.
         /// </summary>
         public void GetISINMasterDetailsAsync(string tcMainstring,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -650,7 +608,7 @@ namespace FenraTo.MasterProxy
         /// would still compile.
         /// </summary>
         public void GetDosISINMasterAsync(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -700,7 +658,7 @@ namespace FenraTo.MasterProxy
         /// tnAngleselection and tcMainstring go through unchanged and are not checked.
         /// </summary>
         public void GetcompanylisttblAsync(int tnAngleselection, string tcMainstring,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -743,7 +701,7 @@ namespace FenraTo.MasterProxy
         /// status string. The TwoTier method name drops the Get prefix.
         /// </summary>
         public void GetExProcISINMastAsync(Model.ISINMasterParam vGetProcISINMasterParam, string UserAction,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -785,7 +743,7 @@ namespace FenraTo.MasterProxy
         /// Role buttons come back alongside the slip-book data. The result order is data, then role
         /// buttons.
         /// </summary>
-        public void getSlipBookMasterAsync(object userState)
+        public void getSlipBookMasterAsync(object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -830,7 +788,7 @@ namespace FenraTo.MasterProxy
         /// comes last in TwoTier. Keep the parameter order identical on both paths.
         /// </summary>
         public void GetDosSlipMasterAsync(string ccboDepository, string ccboDepositoryBooktype, string tcfilename, int tncopies, int tnFileType, int nchkentDepo, int nchkentSliptype, string tcFirmname,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -876,7 +834,7 @@ namespace FenraTo.MasterProxy
         /// string, which is null on failure.
         /// </summary>
         public void GetExProcSlipBookMastAsync(Model.slipbookdetailsParam vGetProcSlipBookExeParm, string UserAction,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -918,7 +876,7 @@ namespace FenraTo.MasterProxy
         /// Fetches the voucher series with role buttons. The result order is data, then role
         /// buttons, and the shared RoleButton caveat applies.
         /// </summary>
-        public void getVovSeriesMasterAsync(object userState)
+        public void getVovSeriesMasterAsync(object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -962,7 +920,7 @@ namespace FenraTo.MasterProxy
         /// through the completed event's exception, never as a thrown exception.
         /// </summary>
         public void GetExProcVovSeriesMastAsync(Model.GetVoucharSeriesParam vGetProcVovSeriesMastExeParm, string UserAction,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {

@@ -4,66 +4,6 @@ namespace FenraTo.MasterProxy {
     
     
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
-        
-        /// <summary>
-        /// Role-button list handed to the completion events of the calls that return one. It is a
-        /// field shared by every call on this client, so each event reads whatever the field holds
-        /// when the dispatcher runs its delegate.
-        /// </summary>
-        public System.Collections.Generic.List<string> RoleButton;
-
-        /// <summary>
-        /// Array form filled by the local business-layer calls through their out parameter. It is
-        /// copied into RoleButton before the event is raised.
-        /// </summary>
-        public string[]  RoleButtonArrey;
-
-        public event System.EventHandler<getCategoryDetailsCompletedEventArgs> getCategoryDetailsCompleted;
-        
-        public event System.EventHandler<ExProcCategoryMastCompletedEventArgs> ExProcCategoryMastCompleted;
-        
-        public event System.EventHandler<getInstrumentDetailsCompletedEventArgs> getInstrumentDetailsCompleted;
-        
-        public event System.EventHandler<getDosInstMastCompletedEventArgs> getDosInstMastCompleted;
-        
-        public event System.EventHandler<ExProcInstrumentMastCompletedEventArgs> ExProcInstrumentMastCompleted;
-        
-        public event System.EventHandler<getNarrtionMasterDetailsCompletedEventArgs> getNarrtionMasterDetailsCompleted;
-        
-        public event System.EventHandler<ExProcNarrtionMastCompletedEventArgs> ExProcNarrtionMastCompleted;
-        
-        public event System.EventHandler<getDosNarrMastCompletedEventArgs> getDosNarrMastCompleted;
-        
-        public event System.EventHandler<getEmailButtonEnDeCompletedEventArgs> getEmailButtonEnDeCompleted;
-        
-        public event System.EventHandler<getEmailFaxAutomateCompletedEventArgs> getEmailFaxAutomateCompleted;
-        
-        public event System.EventHandler<ClientEmailFaxSaveCompletedEventArgs> ClientEmailFaxSaveCompleted;
-        
-        public event System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs> getEmailFaxAutomateGridCompleted;
-        
-        public event System.EventHandler<getOpeningBalDetailsCompletedEventArgs> getOpeningBalDetailsCompleted;
-        
-        public event System.EventHandler<getOpeningBalancesCompletedEventArgs> getOpeningBalancesCompleted;
-        
-        public event System.EventHandler<OpningBalSaveCompletedEventArgs> OpningBalSaveCompleted;
-        
-        public event System.EventHandler<GetDosOpbalMasterCompletedEventArgs> GetDosOpbalMasterCompleted;
-        
-        public event System.EventHandler<getSqOffCtclTerminalDetailsCompletedEventArgs> getSqOffCtclTerminalDetailsCompleted;
-        
-        public event System.EventHandler<ExProcSqOffTermMastCompletedEventArgs> ExProcSqOffTermMastCompleted;
-        
-        public event System.EventHandler<GetSetupParametersCompletedEventArgs> GetSetupParametersCompleted;
-        
-        /// <summary>
-        /// Loads category details in the background and raises getCategoryDetailsCompleted on the
-        /// UI thread. The event carries the result and the role buttons in that order.
-        /// </summary>
-        public void getCategoryDetailsAsync(string Option, object userState) {
-           
-            this.vgetCategoryDetailsAsync(Option,userState);
-        }
 
         /// <summary>
         /// The work runs on a pool thread so the UI stays responsive. The result always comes back
@@ -136,7 +76,7 @@ namespace FenraTo.MasterProxy {
         /// Runs a category insert, update or delete as named by UserAction. The returned string
         /// goes back to the UI through ExProcCategoryMastCompleted.
         /// </summary>
-        public void ExProcCategoryMastAsync(Model.CategoryParam vGetProcCategoryParam, string UserAction, object userState) {
+        public void ExProcCategoryMastAsync(Model.CategoryParam vGetProcCategoryParam, string UserAction, object userState = null) {
           
             System.Threading.ThreadPool.QueueUserWorkItem(delegate 
             {
@@ -179,7 +119,7 @@ namespace FenraTo.MasterProxy {
         /// Loads the instrument list together with the role buttons. The event carries the result
         /// and RoleButton in that order.
         /// </summary>
-        public void getInstrumentDetailsAsync(object userState) {
+        public void getInstrumentDetailsAsync(object userState = null) {
 
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
@@ -225,7 +165,7 @@ namespace FenraTo.MasterProxy {
         /// Produces the instrument master report file. The output type is returned alongside the
         /// zipped data.
         /// </summary>
-        public void getDosInstMastAsync(string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState) {
+        public void getDosInstMastAsync(string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -273,7 +213,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Saves instrument master changes and returns the service's status string.
         /// </summary>
-        public void ExProcInstrumentMastAsync(Model.InstrumentMaterParam vGetProcsInstruMastParam, string UserAction, object userState) {
+        public void ExProcInstrumentMastAsync(Model.InstrumentMaterParam vGetProcsInstruMastParam, string UserAction, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -315,7 +255,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Loads narration master details and role buttons.
         /// </summary>
-        public void getNarrtionMasterDetailsAsync(object userState) {
+        public void getNarrtionMasterDetailsAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -358,7 +298,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// OptionName is passed through unchanged to both the local and the remote implementation.
         /// </summary>
-        public void ExProcNarrtionMastAsync(Model.NarrationParam vGetProcsNarrationMastParam, string UserAction, string OptionName, object userState) {
+        public void ExProcNarrtionMastAsync(Model.NarrationParam vGetProcsNarrationMastParam, string UserAction, string OptionName, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -401,7 +341,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Produces the narration master report file. The output type is returned next to the data.
         /// </summary>
-        public void getDosNarrMastAsync(string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState) {
+        public void getDosNarrMastAsync(string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -446,7 +386,7 @@ namespace FenraTo.MasterProxy {
         /// Loads which e-mail buttons are enabled, together with role buttons. Both paths end with
         /// a string array, so handlers see the same result type either way.
         /// </summary>
-        public void getEmailButtonEnDeAsync(object userState) {
+        public void getEmailButtonEnDeAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -500,7 +440,7 @@ namespace FenraTo.MasterProxy {
         /// Fetches the e-mail and fax automation settings for the client string passed in. The
         /// event carries only the zip result.
         /// </summary>
-        public void getEmailFaxAutomateAsync(string tcMainstringClient, object userState) {
+        public void getEmailFaxAutomateAsync(string tcMainstringClient, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -544,7 +484,7 @@ namespace FenraTo.MasterProxy {
         /// Sends both lists in one call: rows to update and rows to insert. saveupdate and
         /// UserAction are passed through unchanged, and the service's status string is returned.
         /// </summary>
-        public void ClientEmailFaxSaveAsync(System.Collections.Generic.List<Model.EmailFaxAutomateSC> loemailfaxupdate, System.Collections.Generic.List<Model.EmailreportlookupSC> loemailfaxinsert, bool saveupdate, string clientcode, string UserAction, object userState) {
+        public void ClientEmailFaxSaveAsync(System.Collections.Generic.List<Model.EmailFaxAutomateSC> loemailfaxupdate, System.Collections.Generic.List<Model.EmailreportlookupSC> loemailfaxinsert, bool saveupdate, string clientcode, string UserAction, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -592,7 +532,7 @@ namespace FenraTo.MasterProxy {
         /// arguments are passed through in the same order on both paths. Only the position of the
         /// out parameter differs.
         /// </summary>
-        public void getEmailFaxAutomateGridAsync(string tcMainstring, bool DosReport, string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, object userState) {
+        public void getEmailFaxAutomateGridAsync(string tcMainstring, bool DosReport, string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -639,7 +579,7 @@ namespace FenraTo.MasterProxy {
         /// Loads opening-balance setup data. It takes no arguments, and no role buttons are
         /// returned.
         /// </summary>
-        public void getOpeningBalDetailsAsync(object userState) {
+        public void getOpeningBalDetailsAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -683,7 +623,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Loads opening balances for one branch, exchange and product code combination.
         /// </summary>
-        public void getOpeningBalancesAsync(string tcBranchcode, string tcExchangecode, string tcProductCode, object userState) {
+        public void getOpeningBalancesAsync(string tcBranchcode, string tcExchangecode, string tcProductCode, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -728,7 +668,7 @@ namespace FenraTo.MasterProxy {
         /// Saves opening balances. loOpBal is passed as a single string, and DrCREqual is forwarded
         /// unchanged with the other fields. The service returns a status string.
         /// </summary>
-        public void OpningBalSaveAsync(string loOpBal, bool DrCREqual, string ccboBranch, string ccboExch, string CSEGMENTPERMITTED, string FinStartdate, int tnProductcode, object userState) {
+        public void OpningBalSaveAsync(string loOpBal, bool DrCREqual, string ccboBranch, string ccboExch, string CSEGMENTPERMITTED, string FinStartdate, int tnProductcode, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -773,7 +713,7 @@ namespace FenraTo.MasterProxy {
         /// Produces the opening-balance report. The two nchk flags are passed as ints exactly as
         /// received.
         /// </summary>
-        public void GetDosOpbalMasterAsync(string ccboExch, string ccboBranch, string tcfilename, int tncopies, int tnFileType, int nchkentExch, int nchkentBranch, string tcFirmname, object userState) {
+        public void GetDosOpbalMasterAsync(string ccboExch, string ccboBranch, string tcfilename, int tncopies, int tnFileType, int nchkentExch, int nchkentBranch, string tcFirmname, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -818,7 +758,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Loads square-off terminal details for the given option type, plus role buttons.
         /// </summary>
-        public void getSqOffCtclTerminalDetailsAsync(string Optiontyp, object userState) {
+        public void getSqOffCtclTerminalDetailsAsync(string Optiontyp, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -866,7 +806,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Saves square-off terminal master changes according to OptionTyp.
         /// </summary>
-        public void ExProcSqOffTermMastAsync(Model.SqOffCtclTerminalParam vGetProcSqOffTermParam, string OptionTyp, object userState) {
+        public void ExProcSqOffTermMastAsync(Model.SqOffCtclTerminalParam vGetProcSqOffTermParam, string OptionTyp, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 
@@ -911,7 +851,7 @@ namespace FenraTo.MasterProxy {
         /// Loads setup parameters. Pass a RecordNum or set AllRecords, and the record count comes
         /// back alongside the data.
         /// </summary>
-        public void GetSetupParametersAsync(System.Nullable<int> RecordNum, bool AllRecords, object userState) {
+        public void GetSetupParametersAsync(System.Nullable<int> RecordNum, bool AllRecords, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
             {
 

@@ -33,8 +33,6 @@ namespace FenraTo.MasterProxy {
                 }
             }
         }
-        
-        public event SetSetupParametersCompletedEventHandler SetSetupParametersCompleted;
         public void SetSetupParametersAsync(string CBackupDrive, string CRunDate, string CRunTime, string CHelpOn, string CCity, string CJurisdiction, string CContractBillHeader, string CTradeTimePrint, DateTime DFinancialStartDate, DateTime DFinancialEndDate, string CPrt80132, DateTime DLDStartDate, DateTime DLDEndDate, string CDosPrintout, string CFaYear, string CPangir, string CLastPage, string CFinStatement1, string CFinStatement2, string CFinStatement3, string CFinStatement4, string CFinStatement5, string CSpecial, string CASPEmail, string CNewVersion, string CFinStatement6, string CFinStatement7, string CFinStatement8, string CDMarkSame, string CRoundOffNetAmount, string CTurnOverBrokJV, string CExcludeAuction, string CContractGenerationAttend, string CHDFCepay, string CIgnoreProDR, string CMarginAcrossCompanies, string CHyperThreadedMode, string CWebsite, string CAllowSpecialJV, string CPoaStockAcrossCompanies, string CPartnerShipFirm, string CLDCdslBackOffice, string CLDNsdlBackOffice, string CBillAbove10000, string CDemStatement1, string CDemStatement2, string CDemStatement3, string CDemStatement4, string CProductSeperateBrokerage, long NNbfcNetWorth, int NNbfcClientLimit, long NNbfcMinimumBalance, long NNbfcBreakupValue, string CNFDStartTime, string CNFDEndTime, DateTime DGlobalStartDate, DateTime DGlobalEndDate, string CAsianSegmentAccount, string CChangeMasterAcctPosting, string CMaintainScripwiseCharges, string CEmailId, string CInstitutionBrokerCode, string CSTPPathForFT, string CSTPPathForNsdl, string CStpPathForNseIT, string CCountryNname, int NAllowMultiLogin, int NAllowSingleSession, int NAllowSingleSignOn, int NSMSProvider, string CAsianFOSegmentAccount, string CAsianCurSegmentAccount, string CKraCompanyCode, string CMarStatement1, string CMarStatement2, string CMarStatement3, string CMarStatement4, string CMarStatement5, string COmgeoBrokerAcronym, string CSTPPathForDerFT, string CSTPPathForDerNsdl, string CSTPPathForDerNseIT, string CSTPPathForOmgeoCash, string CSTPPathForOmgeoDer, string COmgeoMachineID, string CNsdlKRACompanyCode, string CDotExKRACompanyCode, string CPathForCams, string Description, string Ccinnumber, string CDelRequestEndTime, string CChequePath, string CNeftPath, string CTransferPath, string cFicode, string cRegioncode, string cBranchcode, string cIpvorgcode, string cEmpCode, System.Double NSEBIMTFNETWORTH, int naspuniqueid, string CIGNOREPANVERIFICATION, string strPledgeRequestTime, string strPledgeReqendTime, int NALTERNETSMSPROVIDER, DateTime DITRSTARTCASHDATE, DateTime DITRENDCASHDATE, DateTime DITRSTARTFODATE, DateTime DITRENDFODATE, DateTime DITRCASHMARKETDATE, DateTime DITRFOMARKETDATE, string strUccregdcutoffTime, string CLDCCMBACKOFFICE, object userState = null) {
                     // Each call gets its own dedicated thread rather than a pool thread. The
                     // lambda captures every argument, so the caller can return at once, and the
@@ -135,8 +133,6 @@ namespace FenraTo.MasterProxy {
                 }
             }
         }
-        
-        public event getBankPledgeMasterCompletedEventHandler getBankPledgeMasterCompleted;
         /// <summary>
         /// vRecordnumber is nullable and is passed through unchanged. AllRecords, SearchRecord and
         /// lcPledgeCode are forwarded as given, so their combined meaning is decided by the
@@ -202,8 +198,6 @@ namespace FenraTo.MasterProxy {
             }
         }
         
-        public event SearchBankPledgeMasterCompletedEventHandler SearchBankPledgeMasterCompleted;
-        
         /// <summary>
         /// Both strings are forwarded untouched. Any handling of empty or null search text happens
         /// in the business layer or the service.
@@ -254,8 +248,6 @@ namespace FenraTo.MasterProxy {
                 }
             }
         }
-        
-        public event BankPledgeUpdateDeleteCompletedEventHandler BankPledgeUpdateDeleteCompleted;
         /// <summary>
         /// tcOptionType is passed through as is, and the business layer decides from it whether the
         /// call updates or deletes. The string result is handed to the handler without being
@@ -308,8 +300,6 @@ namespace FenraTo.MasterProxy {
             }
         }
         
-        public event getBankPledgeScripCompletedEventHandler getBankPledgeScripCompleted;
-        
         /// <summary>
         /// tnExchPledge is forwarded as an int code. Its allowed values are defined by the business
         /// layer.
@@ -360,8 +350,6 @@ namespace FenraTo.MasterProxy {
                 }
             }
         }
-        
-        public event BankPledgeScripSaveCompletedEventHandler BankPledgeScripSaveCompleted;
          /// <summary>
          /// tcXmlFile is passed through as a string to both branches. It is neither parsed nor
          /// validated on the client.
@@ -427,8 +415,6 @@ namespace FenraTo.MasterProxy {
             }
         }
         
-        public event GetBeneficiaryMasterCompletedEventHandler GetBeneficiaryMasterCompleted;
-        
         /// <summary>
         /// Same pattern as the bank pledge loader. The count and the role list come back through
         /// out parameters, and the remote call again lists its out parameters first.
@@ -486,8 +472,6 @@ namespace FenraTo.MasterProxy {
             }
         }
         
-        public event BeneficiaryMasterDetailsCompletedEventHandler BeneficiaryMasterDetailsCompleted;
-        
         /// <summary>
         /// There are no inputs. Only userState is carried through to the completion.
         /// </summary>
@@ -537,8 +521,6 @@ namespace FenraTo.MasterProxy {
                 }
             }
         }
-        
-        public event GetBeneficiaryDetailsCompletedEventHandler GetBeneficiaryDetailsCompleted;
         
         /// <summary>
         /// The parameter object is captured by reference. Changing it on the caller's side before
@@ -590,8 +572,6 @@ namespace FenraTo.MasterProxy {
                 }
             }
         }
-        
-        public event SearchBeneficiaryMasterCompletedEventHandler SearchBeneficiaryMasterCompleted;
         
         public void SearchBeneficiaryMasterAsync(string lcSearchstring, string lcSubString, object userState = null) {
                     Thread thread = new Thread(delegate() {
@@ -651,8 +631,6 @@ namespace FenraTo.MasterProxy {
             }
         }
         
-        public event getCTCLterminalDetailsCompletedEventHandler getCTCLterminalDetailsCompleted;
-        
         /// <summary>
         /// The remote method is named getCTCLterminalDetails, while the in-process one is
         /// getCTCLterminal. Both fill the role list that is returned at index 1.
@@ -704,8 +682,6 @@ namespace FenraTo.MasterProxy {
                 }
             }
         }
-        
-        public event ExProcCTCLterminalCompletedEventHandler ExProcCTCLterminalCompleted;
         
         /// <summary>
         /// UserAction is forwarded unchanged alongside the parameter object. The action is chosen
@@ -769,8 +745,6 @@ namespace FenraTo.MasterProxy {
             }
         }
         
-        public event GetDosCTCLTerminalCompletedEventHandler GetDosCTCLTerminalCompleted;
-        
         /// <summary>
         /// tncopies and tnFileType are forwarded as given. No range check is done on the client.
         /// </summary>
@@ -827,42 +801,5 @@ namespace FenraTo.MasterProxy {
             }
             
         }
-        
-        /// <summary>
-        /// The role list lands in the RoleButton field, as in the other role-returning loaders.
-        /// </summary>
-        public  void getDirectClientMasterDetailsAsync(object userState = null) {
-                    Thread thread = new Thread(delegate() {
-                                    System.Exception _Exception = null;
-                                    Model.clsZipFile mResult =null;
-                                    try
-                                    {
-                                    if ((this.TwoTier == true)) {
-                                    BLL.bllDirectClientMaster lclsDirectClientMaster = new BLL.bllDirectClientMaster(this.CurrentUserObj);
-                                    // The in-process result and the role array are filled by the
-                                    // business layer. The array is then copied into the RoleButton
-                                    // field.
-                                    mResult = lclsDirectClientMaster.GetDirectClientMasterDetails(out RoleButtonArrey);
-                                    this.RoleButton = new List<string>(RoleButtonArrey);
-                                    }
-                                    else
-                                    {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
-                                    // The remote branch writes the role list straight into the
-                                    // RoleButton field.
-                                    mResult = l_Service.getDirectClientMasterDetails(out RoleButton);
-                                    }
-                                    }
-                                    catch (Exception ex){
-                                        _Exception = ex;
-                                    }
-                                    System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate()
-                                    {
-                                    }));
-                                });
-                    // As a background thread, this call will not delay application exit.
-                    thread.IsBackground = true;
-                    thread.Start();
-            }
     }
 }

@@ -5,65 +5,6 @@ namespace FenraTo.MasterProxy {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraTo.MasterProxy.MasterService>, FenraTo.MasterProxy.MasterService {
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetPostingAccountCompletedEventArgs> GetPostingAccountCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetPostingAccountDetailCompletedEventArgs> GetPostingAccountDetailCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetPostAccountDtlUpdateCompletedEventArgs> GetPostAccountDtlUpdateCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> SpecialBrokDeleCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.getSpecialBrokOtherDtlsCompletedEventArgs> getSpecialBrokOtherDtlsCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetSpecialTermsBrokDetailsCompletedEventArgs> GetSpecialTermsBrokDetailsCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetSpecialTermCondBrokerageUpdateCompletedEventArgs> GetSpecialTermCondBrokerageUpdateCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetDealerMasterViewCompletedEventArgs> GetDealerMasterViewCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetDealerMasterDetailsCompletedEventArgs> GetDealerMasterDetailsCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.SearchDealerMasterCompletedEventArgs> SearchDealerMasterCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetDealerMasterUpdateCompletedEventArgs> GetDealerMasterUpdateCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetBranchMasterViewCompletedEventArgs> GetBranchMasterViewCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetBranchMasterDetailsCompletedEventArgs> GetBranchMasterDetailsCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetBranchMasterUpdateCompletedEventArgs> GetBranchMasterUpdateCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetSetupBankUniqueNoCompletedEventArgs> GetSetupBankUniqueNoCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetSetupAccountsMasterCompletedEventArgs> GetSetupAccountsMasterCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetDosSetupAccountsMasterCompletedEventArgs> GetDosSetupAccountsMasterCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetSetupAccountsDetailsCompletedEventArgs> GetSetupAccountsDetailsCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.SearchSetupAccountMasterCompletedEventArgs> SearchSetupAccountMasterCompleted;
-
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetSetupAccountMasterUpdateCompletedEventArgs> GetSetupAccountMasterUpdateCompleted;
 
         /// <remarks/>
         public event System.EventHandler<FenraTo.MasterProxy.GetSetupDividendReferenceMasterCompletedEventArgs> GetSetupDividendReferenceMasterCompleted;
@@ -133,7 +74,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetPostingAccountDetailAsync(string tcCallModule, object userState) {
+        public void GetPostingAccountDetailAsync(string tcCallModule, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 				string vCBDetail = string.Empty;
@@ -178,7 +119,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetPostAccountDtlUpdateAsync(Model.PostingAccountDetailSC vPostingAccountDetailSC, string UserAction, object userState) {
+        public void GetPostAccountDtlUpdateAsync(Model.PostingAccountDetailSC vPostingAccountDetailSC, string UserAction, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 
@@ -221,7 +162,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void SpecialBrokDeleAsync(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcClientcode, string tcScripcode, int tnProductcode, object userState) {
+        public void SpecialBrokDeleAsync(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcClientcode, string tcScripcode, int tnProductcode, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 
@@ -262,7 +203,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void getSpecialBrokOtherDtlsAsync(object userState) {
+        public void getSpecialBrokOtherDtlsAsync(object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 				List<string> lcArray1;
@@ -308,7 +249,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetSpecialTermsBrokDetailsAsync(string lcClientCode, string tcMainString, string tcSubString, string p_Error, object userState) {
+        public void GetSpecialTermsBrokDetailsAsync(string lcClientCode, string tcMainString, string tcSubString, string p_Error, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 
@@ -351,7 +292,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetSpecialTermCondBrokerageUpdateAsync(System.Collections.Generic.List<Model.SpecialTermsConditionBrokParam> vSpecialTermsConditionBrokParam, string UserAction, object userState) {
+        public void GetSpecialTermCondBrokerageUpdateAsync(System.Collections.Generic.List<Model.SpecialTermsConditionBrokParam> vSpecialTermsConditionBrokParam, string UserAction, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 
@@ -395,7 +336,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetDealerMasterViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcOptionType, object userState) {
+        public void GetDealerMasterViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcOptionType, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 				int vCount = 0, SearchRecNo = 0;
@@ -441,7 +382,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetDealerMasterDetailsAsync(object userState) {
+        public void GetDealerMasterDetailsAsync(object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 				List<string> lcArray1;
@@ -487,7 +428,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void SearchDealerMasterAsync(string lcSearchstring, string lcSubString, object userState) {
+        public void SearchDealerMasterAsync(string lcSearchstring, string lcSubString, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 
@@ -529,7 +470,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetDealerMasterUpdateAsync(Model.DealerMasterParam vDealerMasterParam, string UserAction, object userState) {
+        public void GetDealerMasterUpdateAsync(Model.DealerMasterParam vDealerMasterParam, string UserAction, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 
@@ -570,7 +511,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetBranchMasterViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, bool SearchRecord, string lcOownCode, object userState) {
+        public void GetBranchMasterViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, bool SearchRecord, string lcOownCode, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 				int vCount = 0;
@@ -614,7 +555,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetBranchMasterDetailsAsync(string OptionType, object userState) {
+        public void GetBranchMasterDetailsAsync(string OptionType, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 				List<string> lcArray1;
@@ -661,7 +602,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetBranchMasterUpdateAsync(Model.BranchMasterParam vBranchMasterParam, string UserAction, object userState) {
+        public void GetBranchMasterUpdateAsync(Model.BranchMasterParam vBranchMasterParam, string UserAction, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 
@@ -702,7 +643,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetSetupBankUniqueNoAsync(object userState) {
+        public void GetSetupBankUniqueNoAsync(object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 
@@ -743,7 +684,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetSetupAccountsMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType, object userState) {
+        public void GetSetupAccountsMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 
@@ -791,7 +732,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetDosSetupAccountsMasterAsync(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState) {
+        public void GetDosSetupAccountsMasterAsync(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 				string p_OutputType = string.Empty;
@@ -836,7 +777,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetSetupAccountsDetailsAsync(object userState) {
+        public void GetSetupAccountsDetailsAsync(object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 				List<string> lcArray1;
@@ -884,7 +825,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void SearchSetupAccountMasterAsync(string lcSearchstring, string lcSubString, object userState) {
+        public void SearchSetupAccountMasterAsync(string lcSearchstring, string lcSubString, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 
@@ -926,7 +867,7 @@ namespace FenraTo.MasterProxy {
         }
 
         /// <remarks/>
-        public void GetSetupAccountMasterUpdateAsync(Model.SetupAccountsParam vSetupAccountsParam, string UserAction, object userState) {
+        public void GetSetupAccountMasterUpdateAsync(Model.SetupAccountsParam vSetupAccountsParam, string UserAction, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
 			{
 

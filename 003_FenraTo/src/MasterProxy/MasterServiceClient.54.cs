@@ -12,7 +12,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// method only queues work on the UI dispatcher, so it returns before the search runs, and any
     /// exception reaches the handler through the event args instead of the caller.
     /// </summary>
-    public void getfamilyMasterSearchAsync(string tcMainstring, object userState) {
+    public void getfamilyMasterSearchAsync(string tcMainstring, object userState = null) {
         // This queues the work on the UI dispatcher, not on a thread-pool thread, so the BLL or
         // service call runs on the dispatcher thread when the queued delegate is processed.
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
@@ -44,7 +44,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Loads courier rows along with a row count and the role-button list. The handler receives
     /// them as mResult, vCount and RoleButton, in that order.
     /// </summary>
-    public void GetCourierMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState) {
+    public void GetCourierMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
             // vCount starts at 0 so that, if the call fails, the handler still receives a defined
             // count.
@@ -81,7 +81,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Saves a courier row for the given UserAction. The handler receives the returned string and
     /// gMessage, in that order.
     /// </summary>
-    public void SetCourierMasterAsync(Model.getCourierMaster vCourierParam, string UserAction, object userState) {
+    public void SetCourierMasterAsync(Model.getCourierMaster vCourierParam, string UserAction, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       Exception _Exception = null;
                                                                       // Both strings start empty, not null, so a failed
@@ -118,7 +118,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// on both paths.
     /// </summary>
     public void GetSubfamilyAsync(int tnAngleselection, string tcMainString, string cOutputFileName,
-                                  int NoOfCopies, string tcCompnayName, string cAction, object userState) {
+                                  int NoOfCopies, string tcCompnayName, string cAction, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -148,7 +148,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Loads sub-group rows. IsLoadCountry is passed through to both paths. The handler receives
     /// mResult, vCount and RoleButton.
     /// </summary>
-    public void GetSubGroupMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string vSubGroupCode, bool IsLoadCountry, string tcOptionType, object userState) {
+    public void GetSubGroupMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string vSubGroupCode, bool IsLoadCountry, string tcOptionType, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
             int vCount = 0;
             Exception _Exception = null;
@@ -181,7 +181,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Saves a sub-group using a FullFamilyMaster payload. The handler receives the result string
     /// and gMessage.
     /// </summary>
-    public void SetSubGroupMasterAsync(Model.FullFamilyMaster vSubGroupParam, string UserAction, object userState) {
+    public void SetSubGroupMasterAsync(Model.FullFamilyMaster vSubGroupParam, string UserAction, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       Exception _Exception = null;
                                                                       // These start empty, so a failure delivers empty
@@ -218,7 +218,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Sub-group search. It carries only a result and no count, so the event args hold a single
     /// item.
     /// </summary>
-    public void getSubGroupMasterSearchAsync(string tcMainstring, object userState) {
+    public void getSubGroupMasterSearchAsync(string tcMainstring, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -244,7 +244,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Loads analyst rows, plus a count and role buttons, in the same three-item shape as the other
     /// paged loads.
     /// </summary>
-    public void GetAnalystMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string vAnalystCode, string tcOptionType, object userState) {
+    public void GetAnalystMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string vAnalystCode, string tcOptionType, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       int vCount = 0;
                                                                       Exception _Exception = null;
@@ -280,7 +280,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// <summary>
     /// Saves an analyst row for UserAction. The handler receives the result string and gMessage.
     /// </summary>
-    public void SetAnalystMasterAsync(Model.getAnalystMaster vAnalystParam, string UserAction, object userState) {
+    public void SetAnalystMasterAsync(Model.getAnalystMaster vAnalystParam, string UserAction, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       Exception _Exception = null;
                                                                       // Starting empty means the handler sees empty
@@ -313,7 +313,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Loads analyst stock calls. The inputs match the analyst load, but this calls
     /// GetScripAnalystMaster.
     /// </summary>
-    public void GetScripAnalystMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string vAnalystCode, string tcOptionType, object userState) {
+    public void GetScripAnalystMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string vAnalystCode, string tcOptionType, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       int vCount = 0;
                                                                       Exception _Exception = null;
@@ -349,7 +349,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Records an analyst call for a scrip. The stop loss, target price and time window are passed
     /// through unchanged, with no checks here.
     /// </summary>
-    public void SetScripAnalystAsync(string tcOptionType, string tcAnalystcode, string tcScripcode, string tcCalltype, string tcBuysell, double tnStoploss, double tnTargetprice, System.DateTime tdStarttime, System.DateTime tdEndttime, object userState) {
+    public void SetScripAnalystAsync(string tcOptionType, string tcAnalystcode, string tcScripcode, string tcCalltype, string tcBuysell, double tnStoploss, double tnTargetprice, System.DateTime tdStarttime, System.DateTime tdEndttime, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       Exception _Exception = null;
                                                                       // Unlike the other Set methods, this result starts
@@ -384,7 +384,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Fetches query-configuration details and the next format number. The handler receives mResult
     /// and tnNextFormatNo.
     /// </summary>
-    public void GetQueryFIICheckGet_DetailsAsync(string tcClientCode, string tcSegment, int tnFormatNumber, string tcUserState, object userState) { 
+    public void GetQueryFIICheckGet_DetailsAsync(string tcClientCode, string tcSegment, int tnFormatNumber, string tcUserState, object userState = null) { 
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
             // Stays 0 if the call fails before the out value is set.
             int tnNextFormatNo = 0; 
@@ -418,7 +418,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Configuration view load. SearchRecord, the code, the segment and the format number are
     /// passed through with paging.
     /// </summary>
-    public void GetQueryFIIConfMasterViewAsync(Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcSegment, int lnFormatNumber, string tcOptionType, object userState) {
+    public void GetQueryFIIConfMasterViewAsync(Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcSegment, int lnFormatNumber, string tcOptionType, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       int vCount = 0;
                                                                       Exception _Exception = null;
@@ -456,7 +456,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Sends a configuration update together with a file path and name. The handler receives only
     /// the result string, which is null on failure.
     /// </summary>
-    public void GetQueryFIIConfMasterUpdateAsync(Model.QueryFIIConfDetailsParam vQueryFIIConfParam, string filePath, string fileName, string UserAction, object userState) {
+    public void GetQueryFIIConfMasterUpdateAsync(Model.QueryFIIConfDetailsParam vQueryFIIConfParam, string filePath, string fileName, string UserAction, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate
         {
             string mResult = null;
@@ -487,7 +487,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Searches configurations by a main string and a sub-string. A single-item result, null on
     /// failure.
     /// </summary>
-    public void SearchQueryFIIConfMasterAsync(string lcSearchstring, string lcSubString, object userState) {
+    public void SearchQueryFIIConfMasterAsync(string lcSearchstring, string lcSubString, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
@@ -517,7 +517,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// <summary>
     /// Sends zone details for UserAction. The string result is null if the call throws.
     /// </summary>
-    public void GetZoneDetailsAsync(Model.ZonalParam vZonalParam, string UserAction, object userState) {
+    public void GetZoneDetailsAsync(Model.ZonalParam vZonalParam, string UserAction, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       Exception _Exception = null;
                                                                       string mResult = null;
@@ -546,7 +546,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// <summary>
     /// Loads zones with a count, but with no role buttons, so the event args hold two items.
     /// </summary>
-    public void GetZonalAsync(Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, object userState) {
+    public void GetZonalAsync(Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       int vCount = 0;
                                                                       Exception _Exception = null;
@@ -580,7 +580,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
     /// Loads introducer rows with a count and no role buttons. The filter parameter is named
     /// vCourierCode, and it is passed through as it is.
     /// </summary>
-    public void GetIntroducerMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState) {
+    public void GetIntroducerMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState = null) {
         System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                                                                       int vCount = 0;
                                                                       Exception _Exception = null;
@@ -608,10 +608,6 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                                                                  new FenraTo.MasterProxy.GetIntroducerMasterCompletedEventArgs(new object[] { mResult, vCount }, _Exception, false, userState));
                                                                           });
                                                                   });
-    }
-
-    
-    public void SetIntroducerMasterAsync(Model.FullIntroducerMaster vIntroducerParam, string UserAction, object userState) {
     }
 }
 }

@@ -9,7 +9,7 @@ namespace FenraTo.MasterProxy {
         /// thread, and SetIntroducerMasterCompleted is raised later on the WPF dispatcher. Its
         /// results are the returned string followed by the message text, in that order.
         /// </summary>
-        public void SetIntroducerMasterAsync(Model.FullIntroducerMaster vIntroducerParam, string UserAction, object userState) {
+        public void SetIntroducerMasterAsync(Model.FullIntroducerMaster vIntroducerParam, string UserAction, object userState = null) {
             MasterServiceClient client = this;
             
             // Any exception from either tier is caught and handed to the completion event rather
@@ -52,7 +52,7 @@ namespace FenraTo.MasterProxy {
         /// Loads team leader records. AllRecords and the nullable record number are passed on as
         /// given, and the total count comes back next to the packed result.
         /// </summary>
-        public void GetTeamLeaderMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState) {
+        public void GetTeamLeaderMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -82,7 +82,7 @@ namespace FenraTo.MasterProxy {
         /// Saves a team leader record. Unlike the introducer save, this result starts as null, so a
         /// handler sees null rather than an empty string when the call fails.
         /// </summary>
-        public void SetTeamLeaderMasterAsync(Model.FullTeamLederMaster vTeamLeaderMasterParam, string UserAction, object userState) {
+        public void SetTeamLeaderMasterAsync(Model.FullTeamLederMaster vTeamLeaderMasterParam, string UserAction, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -109,7 +109,7 @@ namespace FenraTo.MasterProxy {
         /// Loads reference records along with the role-button list that comes with them. That list
         /// is stored on the client as well as passed to the completion.
         /// </summary>
-        public void GetReferenceMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, object userState) {
+        public void GetReferenceMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -148,7 +148,7 @@ namespace FenraTo.MasterProxy {
         /// Fetches the state list for references. No paging or filter arguments are involved, and
         /// the result is the only value in the array.
         /// </summary>
-        public void GenerateRefStateListAsync(object userState) {
+        public void GenerateRefStateListAsync(object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -173,7 +173,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Saves a reference record. The result is null and the message empty if the call throws.
         /// </summary>
-        public void SetReferenceMasterAsync(Model.getReferenceMaster vReferenceMasterParam, string UserAction, object userState) {
+        public void SetReferenceMasterAsync(Model.getReferenceMaster vReferenceMasterParam, string UserAction, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -201,7 +201,7 @@ namespace FenraTo.MasterProxy {
         /// pattern. Each takes no arguments and returns a single packed result, which stays null on
         /// failure.
         /// </summary>
-        public void GetOccupationAsync(object userState) {
+        public void GetOccupationAsync(object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -223,7 +223,7 @@ namespace FenraTo.MasterProxy {
             });
         }
         
-        public void GetDesignationAsync(object userState) {
+        public void GetDesignationAsync(object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -245,7 +245,7 @@ namespace FenraTo.MasterProxy {
             });
         }
         
-        public void GetAddProofAsync(object userState) {
+        public void GetAddProofAsync(object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -267,7 +267,7 @@ namespace FenraTo.MasterProxy {
             });
         }
         
-        public void GetFatcaMastersAsync(object userState) {
+        public void GetFatcaMastersAsync(object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -293,7 +293,7 @@ namespace FenraTo.MasterProxy {
         /// Loads relationship records with the same paging arguments and count handling as the team
         /// leader load.
         /// </summary>
-        public void GetRelationshipMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState) {
+        public void GetRelationshipMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -319,7 +319,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Saves a relationship record. Results are the returned string and then the message.
         /// </summary>
-        public void SetRelationshipMasterAsync(Model.GetRelationshipMaster vRelationshipMasterParam, string UserAction, object userState) {
+        public void SetRelationshipMasterAsync(Model.GetRelationshipMaster vRelationshipMasterParam, string UserAction, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -347,7 +347,7 @@ namespace FenraTo.MasterProxy {
         /// vProductCode is passed where other loaders take a courier code. The count comes back
         /// next to the result.
         /// </summary>
-        public void GetFullProductMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vProductCode, string tcOptionType, object userState) {
+        public void GetFullProductMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vProductCode, string tcOptionType, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -373,7 +373,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Saves a product record. On failure the result is null and the message empty.
         /// </summary>
-        public void SetProductMasterAsync(Model.GetProductMaster vProductParam, string UserAction, object userState) {
+        public void SetProductMasterAsync(Model.GetProductMaster vProductParam, string UserAction, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -400,7 +400,7 @@ namespace FenraTo.MasterProxy {
         /// Fetches order pass-on data. The local method name drops the Get prefix used by the
         /// service contract.
         /// </summary>
-        public void GetRemissierorderpassonAsync(object userState) {
+        public void GetRemissierorderpassonAsync(object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -426,7 +426,7 @@ namespace FenraTo.MasterProxy {
         /// Uploads an order file. The file names are passed unchanged to whichever tier runs, and
         /// there is no message output, only a returned string that is null on failure.
         /// </summary>
-        public void RemiserFileUploadAsync(string lcFileName, string tcmainfilename, object userState) {
+        public void RemiserFileUploadAsync(string lcFileName, string tcmainfilename, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -452,7 +452,7 @@ namespace FenraTo.MasterProxy {
         /// This is the bulk counterpart of RemiserFileUploadAsync, with the same arguments and the
         /// same single-string result.
         /// </summary>
-        public void BulkRemiOrdUploadAsync(string lcFileName, string tcmainfilename, object userState) {
+        public void BulkRemiOrdUploadAsync(string lcFileName, string tcmainfilename, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -478,7 +478,7 @@ namespace FenraTo.MasterProxy {
         /// Loads margin data. It has no code filter, only the record number, AllRecords and the
         /// option type, and it returns a count like the other loaders.
         /// </summary>
-        public void OdinMarginDataViewAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState) {
+        public void OdinMarginDataViewAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -505,7 +505,7 @@ namespace FenraTo.MasterProxy {
         /// Saves margin settings. cCalledFor is forwarded unchanged, and only the returned string
         /// reaches the completion.
         /// </summary>
-        public void OdinMarginSaveAsync(Model.modOdionVarMarginParam Modvarmarginparam, string cCalledFor, object userState) {
+        public void OdinMarginSaveAsync(Model.modOdionVarMarginParam Modvarmarginparam, string cCalledFor, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {
@@ -531,7 +531,7 @@ namespace FenraTo.MasterProxy {
         /// Loads bank records. tcOptionName fills the slot that other loaders use for the option
         /// type. Role buttons are handled as in the reference load.
         /// </summary>
-        public void GetCmsBankAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionName, object userState) {
+        public void GetCmsBankAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionName, object userState = null) {
             MasterServiceClient client = this;
             
             System.Threading.ThreadPool.QueueUserWorkItem(e => {

@@ -5,7 +5,7 @@ namespace FenraTo.MasterProxy {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
-        public void getSearchMasterAsync(int tnAngleselection, string lcFilter, int tnOptionNo, string tcsubstring, object userState) {
+        public void getSearchMasterAsync(int tnAngleselection, string lcFilter, int tnOptionNo, string tcsubstring, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -35,7 +35,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetClientAddressAsync(Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, object userState) {
+        public void GetClientAddressAsync(Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -67,7 +67,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void getstatecitylookupAsync(object userState) {
+        public void getstatecitylookupAsync(object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -97,7 +97,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetAddressDetailsAsync(Model.CliAddModificationParam vAddressParam, string UserAction, object userState) {
+        public void GetAddressDetailsAsync(Model.CliAddModificationParam vAddressParam, string UserAction, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -127,7 +127,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetUccDetailsAsync(Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, object userState) {
+        public void GetUccDetailsAsync(Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -159,7 +159,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetUccUpdateAsync(Model.CliUccDetailsParam vUccParam, string UserAction, object userState) {
+        public void GetUccUpdateAsync(Model.CliUccDetailsParam vUccParam, string UserAction, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -189,7 +189,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetNomineeUpdateAsync(Model.CliNomineeDetailsParam vNomineeParam, string UserAction, object userState) {
+        public void GetNomineeUpdateAsync(Model.CliNomineeDetailsParam vNomineeParam, string UserAction, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -219,7 +219,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void getClientGlobalOptionAsync(string OptionName, object userState) {
+        public void getClientGlobalOptionAsync(string OptionName, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -250,7 +250,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetGlobalOptUpdateAsync(Model.CliGlobalOptionParam vGlobalParam, string UserAction, object userState) {
+        public void GetGlobalOptUpdateAsync(Model.CliGlobalOptionParam vGlobalParam, string UserAction, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -280,7 +280,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetClientMastBrokAsync(Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, string TableName, string brcode, string familycode, object userState) {
+        public void GetClientMastBrokAsync(Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, string TableName, string brcode, string familycode, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -312,7 +312,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetBrokMasterAsync(string Tablename, object userState) {
+        public void GetBrokMasterAsync(string Tablename, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -342,7 +342,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetChargeCodeMasterAsync(string Tablename, object userState) {
+        public void GetChargeCodeMasterAsync(string Tablename, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -372,7 +372,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetBrokUpdateAsync(Model.CliMasterParam vUccParam, string UserAction, object userState) {
+        public void GetBrokUpdateAsync(Model.CliMasterParam vUccParam, string UserAction, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -402,7 +402,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetContractSTPSettingAsync(Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, object userState) {
+        public void GetContractSTPSettingAsync(Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -434,7 +434,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetContractSTPDetailsAsync(Model.ClientContractSTPParam vAddressParam, object userState) {
+        public void GetContractSTPDetailsAsync(Model.ClientContractSTPParam vAddressParam, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -464,7 +464,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void getExchangeMasterAsync(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState) {
+        public void getExchangeMasterAsync(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -496,7 +496,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void GetExchangeMasterDetailAsync(Model.getExchangeMast vExchParam, string UserAction, object userState) {
+        public void GetExchangeMasterDetailAsync(Model.getExchangeMast vExchParam, string UserAction, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -526,7 +526,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void getEmployeeTargetMasterAsync(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState) {
+        public void getEmployeeTargetMasterAsync(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -558,7 +558,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void SetEmpTargetMasterAsync(Model.EmployeeTargetMaster vExchParam, object userState) {
+        public void SetEmpTargetMasterAsync(Model.EmployeeTargetMaster vExchParam, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {
@@ -588,7 +588,7 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        public void getGroupExchangeBookAsync(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState) {
+        public void getGroupExchangeBookAsync(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;
             System.Threading.Tasks.Task.Run(() =>
             {

@@ -1,9 +1,6 @@
 namespace FenraTo.MasterProxy {
 	public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
         
-        /// <remarks/>
-        public event System.EventHandler<getClientCountCompletedEventArgs> getClientCountCompleted;
-        
         /// <summary>
         /// Starts a client count lookup for one client code and returns at once; the result arrives
         /// through the completion callback given to InvokeAsync, not through a value returned here.
@@ -19,9 +16,6 @@ namespace FenraTo.MasterProxy {
 			this.InvokeAsync(this.onBegingetClientCount, new object[] {
                         tcClientCode}, this.onBegingetClientCountCompleted, tcClientCode);
 		 }
-
-        /// <remarks/>
-        public event System.EventHandler<getFirstHolderCompletedEventArgs> getFirstHolderCompleted;
 
         /// <summary>
         /// Starts the first holder lookup for one client code; the result is raised later through
@@ -92,9 +86,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-		
-        /// <remarks/>
-        public event System.EventHandler<getSecondHolderCompletedEventArgs> getSecondHolderCompleted;
         
         /// <summary>
         /// Starts the second holder lookup; the result comes through getSecondHolderCompleted on
@@ -151,9 +142,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-		
-        /// <remarks/>
-        public event System.EventHandler<getThirdHolderCompletedEventArgs> getThirdHolderCompleted;
         
         /// <summary>
         /// Starts the third holder lookup; the result is raised through getThirdHolderCompleted.
@@ -205,9 +193,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-		
-        /// <remarks/>
-        public event System.EventHandler<getAdditionalInformCompletedEventArgs> getAdditionalInformCompleted;
         
         /// <summary>
         /// Starts the additional information lookup for one client code.
@@ -257,9 +242,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-		
-        /// <remarks/>
-        public event System.EventHandler<getKRALookupCompletedEventArgs> getKRALookupCompleted;
         
 		/// <summary>
 		/// Takes no client code, so it passes no argument array and a null user state; handlers get
@@ -311,9 +293,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-		
-        /// <remarks/>
-        public event System.EventHandler<getAddnlGridLookupCompletedEventArgs> getAddnlGridLookupCompleted;
         
 		/// <summary>
 		/// Parameterless lookup like getKRALookupAsync; it passes no arguments and a null user
@@ -364,9 +343,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-
-        /// <remarks/>
-        public event System.EventHandler<getjallaLorICompletedEventArgs> getjallaLorICompleted;
 
         /// <summary>
         /// Takes both a code and a name, but only the code is kept as user state; handlers cannot
@@ -425,9 +401,6 @@ namespace FenraTo.MasterProxy {
             );
         }
 
-        /// <remarks/>
-        public event System.EventHandler<getjallaLorIICompletedEventArgs> getjallaLorIICompleted;
-
         /// <summary>
         /// Starts the second teltevel lookup for one client code.
         /// </summary>
@@ -480,9 +453,6 @@ namespace FenraTo.MasterProxy {
             );
         }
 
-        /// <remarks/>
-        public event System.EventHandler<getjallaLorIIICompletedEventArgs> getjallaLorIIICompleted;
-
         /// <summary>
         /// Starts the third teltevel lookup for one client code.
         /// </summary>
@@ -532,9 +502,6 @@ namespace FenraTo.MasterProxy {
             })
             );
         }
-
-        /// <remarks/>
-        public event System.EventHandler<getBrokerageCompletedEventArgs> getBrokerageCompleted;
 		
 		/// <summary>
 		/// Starts the brokerage lookup; the result is raised via getBrokerageCompleted with the
@@ -585,9 +552,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-		
-        /// <remarks/>
-        public event System.EventHandler<getUserDefineDetailIICompletedEventArgs> getUserDefineDetailIICompleted;
 
         /// <summary>
         /// Starts the second user-defined detail lookup for one client code.
@@ -638,9 +602,6 @@ namespace FenraTo.MasterProxy {
             })
             );
         }
-
-        /// <remarks/>
-        public event System.EventHandler<getUserDefineCompletedEventArgs> getUserDefineCompleted;
 		
 		/// <summary>
 		/// Starts the user-defined data lookup for one client code.
@@ -690,9 +651,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-
-        /// <remarks/>
-        public event System.EventHandler<getSmsInfoCompletedEventArgs> getSmsInfoCompleted;
 		
 		/// <summary>
 		/// Starts the SMS settings lookup for one client code.
@@ -742,9 +700,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-
-        /// <remarks/>
-        public event System.EventHandler<getClientStatusCompletedEventArgs> getClientStatusCompleted;
         
         /// <summary>
         /// Starts the client status lookup for one client code.
@@ -794,9 +749,6 @@ namespace FenraTo.MasterProxy {
             })
             );
         }
-
-        /// <remarks/>
-        public event System.EventHandler<getBasicDataIVCompletedEventArgs> getBasicDataIVCompleted;
 
         /// <summary>
         /// Starts the fourth basic data lookup for one client code.
@@ -848,9 +800,6 @@ namespace FenraTo.MasterProxy {
             );
         }
 
-        /// <remarks/>
-        public event System.EventHandler<getJointHolderCompletedEventArgs> getJointHolderCompleted;
-
         /// <summary>
         /// Starts the joint holder lookup for one client code.
         /// </summary>
@@ -900,9 +849,6 @@ namespace FenraTo.MasterProxy {
             })
             );
         }
-
-        /// <remarks/>
-        public event System.EventHandler<getUccMastDetailsCompletedEventArgs> getUccMastDetailsCompleted;
         
         /// <summary>
         /// Starts the UCC master details lookup for one client code.
@@ -950,9 +896,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-
-        /// <remarks/>
-        public event System.EventHandler<getGenOptICompletedEventArgs> getGenOptICompleted;
         
         public void getGenOptIAsync(string tcClientCode) {
             if ((this.onBegingetGenOptI == null)) {
@@ -997,9 +940,6 @@ namespace FenraTo.MasterProxy {
             })
             );
         }
-
-        /// <remarks/>
-        public event System.EventHandler<getGenOptIICompletedEventArgs> getGenOptIICompleted;
 
         /// <summary>
         /// Second general options lookup.
@@ -1048,9 +988,6 @@ namespace FenraTo.MasterProxy {
             );
         }
 
-        /// <remarks/>
-        public event System.EventHandler<getGenOptIIICompletedEventArgs> getGenOptIIICompleted;
-
         /// <summary>
         /// Third general options lookup.
         /// </summary>
@@ -1098,9 +1035,6 @@ namespace FenraTo.MasterProxy {
             );
         }
 
-        /// <remarks/>
-        public event System.EventHandler<getGenOptIVCompletedEventArgs> getGenOptIVCompleted;
-
         /// <summary>
         /// Fourth general options lookup.
         /// </summary>
@@ -1147,9 +1081,6 @@ namespace FenraTo.MasterProxy {
             })
             );
         }
-
-        /// <remarks/>
-        public event System.EventHandler<getGenOptVCompletedEventArgs> getGenOptVCompleted;
         
         /// <summary>
         /// Fifth general options lookup.
@@ -1195,9 +1126,6 @@ namespace FenraTo.MasterProxy {
             })
             );
 		}
-
-        /// <remarks/>
-        public event System.EventHandler<getGenOptVICompletedEventArgs> getGenOptVICompleted;
         
         /// <summary>
         /// Sixth general options lookup; the result is raised via getGenOptVICompleted.

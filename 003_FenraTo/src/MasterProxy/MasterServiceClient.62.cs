@@ -48,7 +48,7 @@ namespace FenraTo.MasterProxy {
 
         
 
-        public void getScripCodedetailsAsync(Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, object userState) {
+        public void getScripCodedetailsAsync(Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, object userState = null) {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             int vCount = 0;
@@ -84,7 +84,7 @@ namespace FenraTo.MasterProxy {
 
         
 
-        public void ScripSearchAsync(string tcmainstring, object userState) {
+        public void ScripSearchAsync(string tcmainstring, object userState = null) {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
@@ -114,7 +114,7 @@ namespace FenraTo.MasterProxy {
 
         
 
-        public void ScripexbooktypeaddAsync(string tcScripcode, string tcScripxmlfile, object userState) {
+        public void ScripexbooktypeaddAsync(string tcScripcode, string tcScripxmlfile, object userState = null) {
             string mResult = null;
             Exception _Exception = null;
             try {
@@ -145,7 +145,7 @@ namespace FenraTo.MasterProxy {
 
 
 
-        public void getReciptExsitingDetailsAsync(object userState) {
+        public void getReciptExsitingDetailsAsync(object userState = null) {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
 
@@ -176,7 +176,7 @@ namespace FenraTo.MasterProxy {
 
         
 
-        public void InsertUpdateReceiptAsync(string tcCode, string tcDesc, int tnreprocess, int tnhoreprocess, string UserAction, object userState) {
+        public void InsertUpdateReceiptAsync(string tcCode, string tcDesc, int tnreprocess, int tnhoreprocess, string UserAction, object userState = null) {
             string mResult = null;
             Exception _Exception = null;
             try {
@@ -205,7 +205,7 @@ namespace FenraTo.MasterProxy {
 
 
      
-        public void getExchangesBranchAsync(object userState)
+        public void getExchangesBranchAsync(object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -241,7 +241,7 @@ namespace FenraTo.MasterProxy {
 
        
       
-        public void SetBeneFiciaryIDMapAsync(string ExchangeCode, string BranchCode, string DPID, string DPCODE, object userState)
+        public void SetBeneFiciaryIDMapAsync(string ExchangeCode, string BranchCode, string DPID, string DPCODE, object userState = null)
         {
             string mResult = null;
             Exception _Exception = null;
@@ -277,7 +277,7 @@ namespace FenraTo.MasterProxy {
        
 
         
-        public void getPOAIDMasterAsync(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState)
+        public void getPOAIDMasterAsync(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -345,7 +345,7 @@ namespace FenraTo.MasterProxy {
 
       
 
-        public void GetPOAIDDetailsAsync(Model.POAIDMasterEntity vPOAIdParam, string UserAction, string OptionType, object userState)
+        public void GetPOAIDDetailsAsync(Model.POAIDMasterEntity vPOAIdParam, string UserAction, string OptionType, object userState = null)
         {
             string mResult = null;
             Exception _Exception = null;
@@ -380,7 +380,7 @@ namespace FenraTo.MasterProxy {
 
         
 
-        public void getChqbouncemasterAsync(object userState)
+        public void getChqbouncemasterAsync(object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -416,7 +416,7 @@ namespace FenraTo.MasterProxy {
 
 
         
-        public void RoleCheckforReqprocmastAsync(object userState)
+        public void RoleCheckforReqprocmastAsync(object userState = null)
         {
             string[] Roleext=null;
             List<string> results = new List<string>();
@@ -459,7 +459,7 @@ namespace FenraTo.MasterProxy {
 
        
 
-        public void GetdataAsync(object userState)
+        public void GetdataAsync(object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -494,7 +494,7 @@ namespace FenraTo.MasterProxy {
 
         
 
-        public void InsertRequestprocMasAsync(Model.ProcessMasterSC _lstobj, string tcFirmNumber, string useraction, object userState)
+        public void InsertRequestprocMasAsync(Model.ProcessMasterSC _lstobj, string tcFirmNumber, string useraction, object userState = null)
         {
             string mResult = null;
             Exception _Exception = null;
@@ -529,7 +529,7 @@ namespace FenraTo.MasterProxy {
 
 
         
-        public void InsertCodeChangeAsync(string FileName, string optionName, object userState)
+        public void InsertCodeChangeAsync(string FileName, string optionName, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -562,7 +562,7 @@ namespace FenraTo.MasterProxy {
         }
 
        
-        public void RoleCheckAsync(string OptionName, object userState)
+        public void RoleCheckAsync(string OptionName, object userState = null)
         {
             string[] Roleext = null;
             List<string> results = new List<string>();
@@ -600,7 +600,7 @@ namespace FenraTo.MasterProxy {
         
 
         
-        public void GetDetailsfromtblAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, object userState)
+        public void GetDetailsfromtblAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -672,7 +672,7 @@ namespace FenraTo.MasterProxy {
 
         
 
-        public void getScripCodeAsync(string tcSubString, object userState)
+        public void getScripCodeAsync(string tcSubString, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -709,7 +709,7 @@ namespace FenraTo.MasterProxy {
 
         
 
-        public void CheckActiveBranchAsync(string lcBranchCode, object userState)
+        public void CheckActiveBranchAsync(string lcBranchCode, object userState = null)
         {
             string mResult = null;
             Exception _Exception = null;
@@ -746,7 +746,7 @@ namespace FenraTo.MasterProxy {
 
         
         
-        public void SearchAccountTableAsync(string lcSearchstring, string lcSubString, object userState)
+        public void SearchAccountTableAsync(string lcSearchstring, string lcSubString, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;

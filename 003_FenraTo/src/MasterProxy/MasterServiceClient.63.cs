@@ -45,7 +45,7 @@ namespace FenraTo.MasterProxy {
         /// Same shape as SearchAccountTableAsync. Fills the branch lookup through bllCodeChange or
         /// the service.
         /// </summary>
-        public void FillBranchLookupAsync(object userState) {
+        public void FillBranchLookupAsync(object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -74,7 +74,7 @@ namespace FenraTo.MasterProxy {
         /// Reads the exchange list. The in-process path uses bllPositionLimit.GetExchange, while
         /// the service method is named getExchange.
         /// </summary>
-        public void getExchangeAsync(object userState) {
+        public void getExchangeAsync(object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -103,7 +103,7 @@ namespace FenraTo.MasterProxy {
         /// Reads position limits for one exchange and expiry date. Both values are passed unchanged
         /// to either path. A failure arrives as Error with a null Result.
         /// </summary>
-        public void getPosLimitAsync(string ldExchange, System.DateTime ldExpirydate, object userState) {
+        public void getPosLimitAsync(string ldExchange, System.DateTime ldExpirydate, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -132,7 +132,7 @@ namespace FenraTo.MasterProxy {
         /// Applies position limits from the named file for the given trade date. The result is the
         /// string returned by the update, and null when it threw.
         /// </summary>
-        public void UpdatePosLimitAsync(string tcFileName, System.DateTime tdTrandate, object userState) {
+        public void UpdatePosLimitAsync(string tcFileName, System.DateTime tdTrandate, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -161,7 +161,7 @@ namespace FenraTo.MasterProxy {
         /// Lists clients for segment closure between startDate and endDate. Both dates are passed
         /// through as given; this method does not check their order.
         /// </summary>
-        public void getClientClosingListAsync(System.DateTime startDate, System.DateTime endDate, object userState) {
+        public void getClientClosingListAsync(System.DateTime startDate, System.DateTime endDate, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -189,7 +189,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Reads the segment closure document through bllSegmentClosure or the service.
         /// </summary>
-        public void getSegmentClosureDocumentAsync(object userState) {
+        public void getSegmentClosureDocumentAsync(object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -217,7 +217,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Reads the firm data for master synchronisation.
         /// </summary>
-        public void getFirmAsync(object userState) {
+        public void getFirmAsync(object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -247,7 +247,7 @@ namespace FenraTo.MasterProxy {
         /// on both paths, so swapping any two changes which detail groups are asked for. The result
         /// is a modMastDetSynch, not a clsZipFile.
         /// </summary>
-        public void GetSynchDetailsAsync(string tcCompFilter, int tcncliadddet, int tcncliuccdet, int tcncliemaildet, int tcncliuserdeffield, int tcnclicontropt, int tcncliremissierdet, object userState) {
+        public void GetSynchDetailsAsync(string tcCompFilter, int tcncliadddet, int tcncliuccdet, int tcncliemaildet, int tcncliuserdeffield, int tcnclicontropt, int tcncliremissierdet, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -275,7 +275,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Lists clients for the turnover brokerage start date screen, filtered by tcMainList.
         /// </summary>
-        public void GetTurnBrokClilistAsync(string tcMainList, object userState) {
+        public void GetTurnBrokClilistAsync(string tcMainList, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -305,7 +305,7 @@ namespace FenraTo.MasterProxy {
         /// business layer or the service. The returned string reaches the handler as Result, and is
         /// null when the insert threw.
         /// </summary>
-        public void InsertDataAsync(string tcClientcode, System.DateTime dtStartDate, string UserAction, object userState) {
+        public void InsertDataAsync(string tcClientcode, System.DateTime dtStartDate, string UserAction, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -334,7 +334,7 @@ namespace FenraTo.MasterProxy {
         /// Deletes the brokerage start date data for one client code. The result is a string, null
         /// on failure.
         /// </summary>
-        public void DeleteDataAsync(string tcClientcode, object userState) {
+        public void DeleteDataAsync(string tcClientcode, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -362,7 +362,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Reads journal details for tcOptionType through bllTurnOverBrokStartDt or the service.
         /// </summary>
-        public void GetJournalDetailAsync(string tcOptionType, object userState) {
+        public void GetJournalDetailAsync(string tcOptionType, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -391,7 +391,7 @@ namespace FenraTo.MasterProxy {
         /// Checks a client code against the client master. The returned string reaches the handler
         /// as Result, and is null when the check threw.
         /// </summary>
-        public void CheckClientMasterAsync(string tcClientcode, object userState) {
+        public void CheckClientMasterAsync(string tcClientcode, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -420,7 +420,7 @@ namespace FenraTo.MasterProxy {
         /// Reads the role check for the turnover brokerage start date screen. The completion
         /// carries two values, retd and RoleButton, in that order.
         /// </summary>
-        public void RoleCheckforTurnBrokStDtAsync(object userState) {
+        public void RoleCheckforTurnBrokStDtAsync(object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 // Unlike the other methods, retd starts as an empty list, so a failure in the
@@ -468,7 +468,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Lists clients for a brokerage type change, filtered by tcFilter.
         /// </summary>
-        public void BrokTypeClientlistAsync(string tcFilter, object userState) {
+        public void BrokTypeClientlistAsync(string tcFilter, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -497,7 +497,7 @@ namespace FenraTo.MasterProxy {
         /// Reads the exchange list for DirFileType through bllBrokTypeChange or the service. This
         /// is separate from getExchangeAsync, which uses bllPositionLimit.
         /// </summary>
-        public void GetExchangeListAsync(string DirFileType, object userState) {
+        public void GetExchangeListAsync(string DirFileType, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -525,7 +525,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Reads brokerage type data for OptName.
         /// </summary>
-        public void GetBrokTypeDataAsync(string OptName, object userState) {
+        public void GetBrokTypeDataAsync(string OptName, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -554,7 +554,7 @@ namespace FenraTo.MasterProxy {
         /// Reads brokerage codes. The in-process method is GetBrokCode, while the service method is
         /// GetBrokeTypeBrokCode.
         /// </summary>
-        public void GetBrokeTypeBrokCodeAsync(object userState) {
+        public void GetBrokeTypeBrokCodeAsync(object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -583,7 +583,7 @@ namespace FenraTo.MasterProxy {
         /// Inserts brokerage type data from tcfilename with flag and OptionName. Unlike the other
         /// insert methods, the result is a clsZipFile rather than a string.
         /// </summary>
-        public void InsertBrokTypeDataAsync(string tcfilename, string flag, string OptionName, object userState) {
+        public void InsertBrokTypeDataAsync(string tcfilename, string flag, string OptionName, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -612,7 +612,7 @@ namespace FenraTo.MasterProxy {
         /// Checks whether a client code exists. The answer arrives as the string Result, and is
         /// null when the check threw.
         /// </summary>
-        public void ClientCodeExistAsync(string tcClientCode, object userState) {
+        public void ClientCodeExistAsync(string tcClientCode, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -640,7 +640,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Reads client names for the given file name.
         /// </summary>
-        public void GetClientNamelistAsync(string tcFilename, object userState) {
+        public void GetClientNamelistAsync(string tcFilename, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -668,7 +668,7 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Reads the state lookup for stamp duty through BLLStateWiseStamp or the service.
         /// </summary>
-        public void getStatelookupAsync(object userState) {
+        public void getStatelookupAsync(object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;
@@ -697,7 +697,7 @@ namespace FenraTo.MasterProxy {
         /// Reads commodity stamp duty details for an exchange, a state and a search code. All three
         /// are passed through in the same order on both paths.
         /// </summary>
-        public void getcommodityDetAsync(string tcExch, string tcState, string tcSearchCode, object userState) {
+        public void getcommodityDetAsync(string tcExch, string tcState, string tcSearchCode, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
                 MasterServiceClient client;
                 System.Exception error = null;

@@ -8,11 +8,6 @@ namespace FenraTo.MasterProxy
 {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService
     {
-        /// <summary>
-        /// Raised on the UI thread once getcommodityDetAsync has finished, carrying the result or
-        /// the captured exception.
-        /// </summary>
-        public event System.EventHandler<getcommodityDetCompletedEventArgs> getcommodityDetCompleted;
 
         /// <summary>
         /// Overload without a user state. It passes null, so handlers cannot tell concurrent calls
@@ -63,8 +58,6 @@ namespace FenraTo.MasterProxy
 
 
         }
-
-        public event System.EventHandler<getDisplayJvInvoicenumberCompletedEventArgs> getDisplayJvInvoicenumberCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -77,7 +70,7 @@ namespace FenraTo.MasterProxy
         /// Loads the JV invoice numbers for a state and a date range. The dates are passed through
         /// as strings, unparsed, so their format is whatever the business layer or service expects.
         /// </summary>
-        public void getDisplayJvInvoicenumberAsync(string tcState, string tcFromDate, string tcToDate, object userState)
+        public void getDisplayJvInvoicenumberAsync(string tcState, string tcFromDate, string tcToDate, object userState = null)
         {
             clsZipFile _Result = default(clsZipFile);
             Exception _Exception = null;
@@ -113,7 +106,6 @@ namespace FenraTo.MasterProxy
                     this.getDisplayJvInvoicenumberCompleted(this, new getDisplayJvInvoicenumberCompletedEventArgs(new object[] { _Result }, _Exception, false, userState));
             }));
         }
-        public event System.EventHandler<getGenerateJvInvoicenumberCompletedEventArgs> getGenerateJvInvoicenumberCompleted;
 
         /// <summary>
         /// Overload with no user state; forwards null.
@@ -127,7 +119,7 @@ namespace FenraTo.MasterProxy
         /// Generates JV invoice numbers for the state and date range, and returns the outcome as a
         /// string instead of a zipped data set.
         /// </summary>
-        public void getGenerateJvInvoicenumberAsync(string tcState, string tcFromDate, string tcToDate, object userState)
+        public void getGenerateJvInvoicenumberAsync(string tcState, string tcFromDate, string tcToDate, object userState = null)
         {
             // Stays null if generation throws, and Error is then set.
             string _Result = default(string);
@@ -162,9 +154,6 @@ namespace FenraTo.MasterProxy
 
         }
 
-
-        public event System.EventHandler<InsertUpdateComDetCompletedEventArgs> InsertUpdateComDetCompleted;
-
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -177,7 +166,7 @@ namespace FenraTo.MasterProxy
         /// Saves the stamp detail rows in one call. The list is handed over as is, and any
         /// validation of empty or null input is left to the business layer or service.
         /// </summary>
-        public void InsertUpdateComDetAsync(System.Collections.Generic.List<Model.StateWiseStampSC> lstDetails, object userState)
+        public void InsertUpdateComDetAsync(System.Collections.Generic.List<Model.StateWiseStampSC> lstDetails, object userState = null)
         {
             // Holds the status string from the save, or null on failure.
             string _Result = default(string);
@@ -210,9 +199,6 @@ namespace FenraTo.MasterProxy
 
 
         }
-
-
-        public event System.EventHandler<getStateWiseStampCompletedEventArgs> getStateWiseStampCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -224,7 +210,7 @@ namespace FenraTo.MasterProxy
         /// <summary>
         /// Loads state-wise stamp data for one exchange and client code pair.
         /// </summary>
-        public void getStateWiseStampAsync(string ExchCode, string Clientcode, object userState)
+        public void getStateWiseStampAsync(string ExchCode, string Clientcode, object userState = null)
         {
             clsZipFile _Result = default(clsZipFile);
 
@@ -256,9 +242,6 @@ namespace FenraTo.MasterProxy
 
         }
 
-
-        public event System.EventHandler<SetStateWiseStampCompletedEventArgs> SetStateWiseStampCompleted;
-
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -271,7 +254,7 @@ namespace FenraTo.MasterProxy
         /// Saves the state rows for the given exchange and client. lClientDet is passed through
         /// unchanged.
         /// </summary>
-        public void SetStateWiseStampAsync(System.Collections.Generic.List<Model.StateWiseStampSC> lstState, string ExchCode, string lClientDet, object userState)
+        public void SetStateWiseStampAsync(System.Collections.Generic.List<Model.StateWiseStampSC> lstState, string ExchCode, string lClientDet, object userState = null)
         {
             string _Result = default(string);
 
@@ -302,8 +285,6 @@ namespace FenraTo.MasterProxy
             }));
 
         }
-
-        public event System.EventHandler<getBranchGrpMasterCompletedEventArgs> getBranchGrpMasterCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -316,7 +297,7 @@ namespace FenraTo.MasterProxy
         /// Returns three values through the event args: the data, the role-button list and a result
         /// message, in that order. The event args read them by position.
         /// </summary>
-        public void getBranchGrpMasterAsync(string OptionName, object userState)
+        public void getBranchGrpMasterAsync(string OptionName, object userState = null)
         {
 
             clsZipFile res = default(clsZipFile);
@@ -366,8 +347,6 @@ namespace FenraTo.MasterProxy
             }));
         }
 
-        public event System.EventHandler<InsertBrGroupCompletedEventArgs> InsertBrGroupCompleted;
-
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -380,7 +359,7 @@ namespace FenraTo.MasterProxy
         /// tcAction selects what the save does. Its values are interpreted by the business layer or
         /// the service.
         /// </summary>
-        public void InsertBrGroupAsync(string tcCtclBrCode, string tcAdminGrpCode, string OptionName, string tcAction, object userState)
+        public void InsertBrGroupAsync(string tcCtclBrCode, string tcAdminGrpCode, string OptionName, string tcAction, object userState = null)
         {
             string _Result = default(string);
 
@@ -411,8 +390,6 @@ namespace FenraTo.MasterProxy
             }));
 
         }
-
-        public event System.EventHandler<DelBranchGrpCompletedEventArgs> DelBranchGrpCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -424,7 +401,7 @@ namespace FenraTo.MasterProxy
         /// <summary>
         /// Deletes the branch-group entry for the given branch code under OptionName.
         /// </summary>
-        public void DelBranchGrpAsync(string tcCtclBrCode, string OptionName, object userState)
+        public void DelBranchGrpAsync(string tcCtclBrCode, string OptionName, object userState = null)
         {
             string _Result = default(string);
 
@@ -454,8 +431,6 @@ namespace FenraTo.MasterProxy
                     this.DelBranchGrpCompleted(this, new DelBranchGrpCompletedEventArgs(new object[] { _Result }, _Exception, false, userState));
             }));
         }
-
-        public event System.EventHandler<getCTCLIPMasterCompletedEventArgs> getCTCLIPMasterCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -467,7 +442,7 @@ namespace FenraTo.MasterProxy
         /// <summary>
         /// Loads the terminal IP master for the option name.
         /// </summary>
-        public void getCTCLIPMasterAsync(string tcOptionName, object userState)
+        public void getCTCLIPMasterAsync(string tcOptionName, object userState = null)
         {
             clsZipFile _Result = default(clsZipFile);
 
@@ -498,8 +473,6 @@ namespace FenraTo.MasterProxy
             }));
         }
 
-        public event System.EventHandler<SaveCTCLIPMastCompletedEventArgs> SaveCTCLIPMastCompleted;
-
 
         /// <summary>
         /// Overload with no user state; forwards null.
@@ -513,7 +486,7 @@ namespace FenraTo.MasterProxy
         /// Saves one IP address and branch pair. tcAction decides the operation. The address string
         /// is passed through without parsing.
         /// </summary>
-        public void SaveCTCLIPMastAsync(string tcOptionName, string tcAction, string tcIpAddr, string tcBranchCode, object userState)
+        public void SaveCTCLIPMastAsync(string tcOptionName, string tcAction, string tcIpAddr, string tcBranchCode, object userState = null)
         {
             string _Result = default(string);
 
@@ -543,8 +516,6 @@ namespace FenraTo.MasterProxy
                     this.SaveCTCLIPMastCompleted(this, new SaveCTCLIPMastCompletedEventArgs(new object[] { _Result }, _Exception, false, userState));
             }));
         }
-
-        public event System.EventHandler<InsertUpdateAppPersonCompletedEventArgs> InsertUpdateAppPersonCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -556,7 +527,7 @@ namespace FenraTo.MasterProxy
         /// <summary>
         /// Saves the approver heads for one provider option. UserAction decides the operation.
         /// </summary>
-        public void InsertUpdateAppPersonAsync(int Noptionprovider, string Cregionhead, string Crmchead, string Cceohead, string Cstockhead, string UserAction, object userState)
+        public void InsertUpdateAppPersonAsync(int Noptionprovider, string Cregionhead, string Crmchead, string Cceohead, string Cstockhead, string UserAction, object userState = null)
         {
             string _Result = default(string);
 
@@ -588,8 +559,6 @@ namespace FenraTo.MasterProxy
 
 
         }
-
-        public event System.EventHandler<InsertUpdateChqRetMasterCompletedEventArgs> InsertUpdateChqRetMasterCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -602,7 +571,7 @@ namespace FenraTo.MasterProxy
         /// Saves one cheque return code with its three stage statuses, final status and default
         /// flag. UserAction decides the operation.
         /// </summary>
-        public void InsertUpdateChqRetMasterAsync(string returncode, string statusI, string statusII, string statusIII, string Finalstatus, int DefaultStatus, string UserAction, object userState)
+        public void InsertUpdateChqRetMasterAsync(string returncode, string statusI, string statusII, string statusIII, string Finalstatus, int DefaultStatus, string UserAction, object userState = null)
         {
             string _Result = default(string);
 
@@ -631,8 +600,6 @@ namespace FenraTo.MasterProxy
                     this.InsertUpdateChqRetMasterCompleted(this, new InsertUpdateChqRetMasterCompletedEventArgs(new object[] { _Result }, _Exception, false, userState));
             }));
         }
-
-        public event System.EventHandler<getChequeBounceBoxMasterCompletedEventArgs> getChequeBounceBoxMasterCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -644,7 +611,7 @@ namespace FenraTo.MasterProxy
         /// <summary>
         /// Returns the data and the role-button list, in that order, in the result array.
         /// </summary>
-        public void getChequeBounceBoxMasterAsync(object userState)
+        public void getChequeBounceBoxMasterAsync(object userState = null)
         {
             clsZipFile _Result = default(clsZipFile);
 
@@ -679,8 +646,6 @@ namespace FenraTo.MasterProxy
 
         }
 
-        public event System.EventHandler<InsertUpdateChqBoxCompletedEventArgs> InsertUpdateChqBoxCompleted;
-
 
         /// <summary>
         /// Overload with no user state; forwards null.
@@ -694,7 +659,7 @@ namespace FenraTo.MasterProxy
         /// Saves one cheque box series with its fill flag and entry limit. The integer values are
         /// passed through unchecked.
         /// </summary>
-        public void InsertUpdateChqBoxAsync(string cboxseries, int nboxfull, int ntotalentriesallowed, string UserAction, object userState)
+        public void InsertUpdateChqBoxAsync(string cboxseries, int nboxfull, int ntotalentriesallowed, string UserAction, object userState = null)
         {
             string _Result = default(string);
 
@@ -725,8 +690,6 @@ namespace FenraTo.MasterProxy
 
         }
 
-        public event System.EventHandler<getSubProductMasterCompletedEventArgs> getSubProductMasterCompleted;
-
 
         /// <summary>
         /// Overload with no user state; forwards null.
@@ -740,7 +703,7 @@ namespace FenraTo.MasterProxy
         /// RecordNum can be null. AllRecords and tcOptionType are passed through for the business
         /// layer or service to interpret.
         /// </summary>
-        public void getSubProductMasterAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState)
+        public void getSubProductMasterAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null)
         {
             clsZipFile _Result = default(clsZipFile);
 
@@ -781,8 +744,6 @@ namespace FenraTo.MasterProxy
 
         }
 
-        public event System.EventHandler<GetSubProductDetailsCompletedEventArgs> GetSubProductDetailsCompleted;
-
 
         /// <summary>
         /// Overload with no user state; forwards null.
@@ -796,7 +757,7 @@ namespace FenraTo.MasterProxy
         /// Despite the name, this returns a status string for the UserAction applied to the given
         /// sub-product.
         /// </summary>
-        public void GetSubProductDetailsAsync(SubProductMasterSC vSubProductParam, string UserAction, object userState)
+        public void GetSubProductDetailsAsync(SubProductMasterSC vSubProductParam, string UserAction, object userState = null)
         {
             string _Result = default(string);
 
@@ -829,8 +790,6 @@ namespace FenraTo.MasterProxy
 
 
         }
-
-        public event System.EventHandler<getCouriermasterdaytodayCompletedEventArgs> getCouriermasterdaytodayCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -843,7 +802,7 @@ namespace FenraTo.MasterProxy
         /// In two-tier mode this calls getCouriermaster, while the remote path calls
         /// getCouriermasterdaytoday. Both must return the same shape.
         /// </summary>
-        public void getCouriermasterdaytodayAsync(string tcOrdercriteria, string tcMainstring, object userState)
+        public void getCouriermasterdaytodayAsync(string tcOrdercriteria, string tcMainstring, object userState = null)
         {
 
             clsZipFile _Result = default(clsZipFile);
@@ -873,8 +832,6 @@ namespace FenraTo.MasterProxy
                     this.getCouriermasterdaytodayCompleted(this, new getCouriermasterdaytodayCompletedEventArgs(new object[] { _Result }, _Exception, false, userState));
             }));
         }
-
-        public event System.EventHandler<getCourierGridDetailsCompletedEventArgs> getCourierGridDetailsCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -886,7 +843,7 @@ namespace FenraTo.MasterProxy
         /// <summary>
         /// The date is sent as a DateTime, so its Kind and time part travel with it unchanged.
         /// </summary>
-        public void getCourierGridDetailsAsync(string tcCourierCode, System.DateTime tdCourierdate, object userState)
+        public void getCourierGridDetailsAsync(string tcCourierCode, System.DateTime tdCourierdate, object userState = null)
         {
 
             clsZipFile _Result = default(clsZipFile);
@@ -917,9 +874,6 @@ namespace FenraTo.MasterProxy
             }));
 
         }
-
-
-        public event System.EventHandler<InsertUpCorierDispatchCompletedEventArgs> InsertUpCorierDispatchCompleted;
         /// <summary>
         /// Overload with no user state; forwards null.
         /// </summary>
@@ -932,7 +886,7 @@ namespace FenraTo.MasterProxy
         /// CourierFile is sent as a single string payload. Its format is defined by the business
         /// layer or the service.
         /// </summary>
-        public void InsertUpCorierDispatchAsync(string CourierFile, object userState)
+        public void InsertUpCorierDispatchAsync(string CourierFile, object userState = null)
         {
             string _Result = default(string);
 
@@ -963,8 +917,6 @@ namespace FenraTo.MasterProxy
 
         }
 
-        public event System.EventHandler<getSpanPickUpDetailsCompletedEventArgs> getSpanPickUpDetailsCompleted;
-
 
         /// <summary>
         /// Overload with no user state; forwards null.
@@ -977,7 +929,7 @@ namespace FenraTo.MasterProxy
         /// <summary>
         /// Loads the span pickup details. The method takes no filter.
         /// </summary>
-        public void getSpanPickUpDetailsAsync(object userState)
+        public void getSpanPickUpDetailsAsync(object userState = null)
         {
             clsZipFile _Result = default(clsZipFile);
 
@@ -1007,8 +959,6 @@ namespace FenraTo.MasterProxy
             }));
         }
 
-        public event System.EventHandler<ChargeCodeSearchCompletedEventArgs> ChargeCodeSearchCompleted;
-
 
         /// <summary>
         /// Overload with no user state; forwards null.
@@ -1021,7 +971,7 @@ namespace FenraTo.MasterProxy
         /// <summary>
         /// Searches charge codes with tcmainstring passed through unchanged.
         /// </summary>
-        public void ChargeCodeSearchAsync(string tcmainstring, object userState)
+        public void ChargeCodeSearchAsync(string tcmainstring, object userState = null)
         {
             clsZipFile _Result = default(clsZipFile);
 

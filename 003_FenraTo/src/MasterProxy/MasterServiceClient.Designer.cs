@@ -1,12 +1,8 @@
 namespace FenraTo.MasterProxy {
     using System;
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraTo.MasterProxy.MasterService>, FenraTo.MasterProxy.MasterService {
-
         #region GetTurnoverBrokerageView
-        public void GetTurnoverBrokerageViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
+
         #endregion
 
         #region GetTurnOverBrokerageBrowse
@@ -15,26 +11,14 @@ namespace FenraTo.MasterProxy {
             });
         }
         #endregion
-
         #region GetTurnOverBrokerageUpdate
-        public void GetTurnOverBrokerageUpdateAsync(Model.TurnOverBrokerageMasterParam vTurnOverBrokerageMasterParam, string UserAction, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetDosTurnOverBrokerage
-        public void GetDosTurnOverBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetClientScripBrokerageView
-        public void GetClientScripBrokerageViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcScripCode, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
+
         #endregion
 
         #region GetClientScripBrokerageBrowse
@@ -176,271 +160,119 @@ namespace FenraTo.MasterProxy {
             });
         }
         #endregion
-
         #region getfamilyMasterSearch
-        public void getfamilyMasterSearchAsync(string tcMainstring, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetCourierMaster
-        public void GetCourierMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region SetCourierMaster
-        public void SetCourierMasterAsync(Model.getCourierMaster vCourierParam, string UserAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetSubfamily
-        public void GetSubfamilyAsync(int tnAngleselection, string tcMainString, string cOutputFileName, int NoOfCopies, string tcCompnayName, string cAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetSubGroupMaster
-        public void GetSubGroupMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vSubGroupCode, bool IsLoadCountry, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region SetSubGroupMaster
-        public void SetSubGroupMasterAsync(Model.FullFamilyMaster vSubGroupParam, string UserAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region getSubGroupMasterSearch
-        public void getSubGroupMasterSearchAsync(string tcMainstring, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetAnalystMaster
-        public void GetAnalystMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vAnalystCode, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region SetAnalystMaster
-        public void SetAnalystMasterAsync(Model.getAnalystMaster vAnalystParam, string UserAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetScripAnalystMaster
-        public void GetScripAnalystMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vAnalystCode, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region SetScripAnalyst
-        public void SetScripAnalystAsync(string tcOptionType, string tcAnalystcode, string tcScripcode, string tcCalltype, string tcBuysell, double tnStoploss, double tnTargetprice, System.DateTime tdStarttime, System.DateTime tdEndttime, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetQueryFIICheckGet_Details
-        public void GetQueryFIICheckGet_DetailsAsync(string tcClientCode, string tcSegment, int tnFormatNumber, string tcUserState, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetQueryFIIConfMasterView
-        public void GetQueryFIIConfMasterViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcSegment, int lnFormatNumber, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetQueryFIIConfMasterUpdate
-        public void GetQueryFIIConfMasterUpdateAsync(Model.QueryFIIConfDetailsParam vQueryFIIConfParam, string filePath, string fileName, string UserAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region SearchQueryFIIConfMaster
-        public void SearchQueryFIIConfMasterAsync(string lcSearchstring, string lcSubString, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetZoneDetails
-        public void GetZoneDetailsAsync(Model.ZonalParam vZonalParam, string UserAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetZonal
-        public void GetZonalAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetIntroducerMaster
-        public void GetIntroducerMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region SetIntroducerMaster
-        public void SetIntroducerMasterAsync(Model.FullIntroducerMaster vIntroducerParam, string UserAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetTeamLeaderMaster
-        public void GetTeamLeaderMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region SetTeamLeaderMaster
-        public void SetTeamLeaderMasterAsync(Model.FullTeamLederMaster vTeamLeaderMasterParam, string UserAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetReferenceMaster
-        public void GetReferenceMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GenerateRefStateList
-        public void GenerateRefStateListAsync(object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region SetReferenceMaster
-        public void SetReferenceMasterAsync(Model.getReferenceMaster vReferenceMasterParam, string UserAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetOccupation
-        public void GetOccupationAsync(object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetDesignation
-        public void GetDesignationAsync(object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetAddProof
-        public void GetAddProofAsync(object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetFatcaMasters
-        public void GetFatcaMastersAsync(object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetRelationshipMaster
-        public void GetRelationshipMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region SetRelationshipMaster
-        public void SetRelationshipMasterAsync(Model.GetRelationshipMaster vRelationshipMasterParam, string UserAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetFullProductMaster
-        public void GetFullProductMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string vProductCode, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region SetProductMaster
-        public void SetProductMasterAsync(Model.GetProductMaster vProductParam, string UserAction, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetRemissierorderpasson
-        public void GetRemissierorderpassonAsync(object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region RemiserFileUpload
-        public void RemiserFileUploadAsync(string lcFileName, string tcmainfilename, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region BulkRemiOrdUpload
-        public void BulkRemiOrdUploadAsync(string lcFileName, string tcmainfilename, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region OdinMarginDataView
-        public void OdinMarginDataViewAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region OdinMarginSave
-        public void OdinMarginSaveAsync(Model.modOdionVarMarginParam Modvarmarginparam, string cCalledFor, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
-        #endregion
 
+        #endregion
         #region GetCmsBank
-        public void GetCmsBankAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionName, object userState = null){
-            System.Threading.Tasks.Task.Factory.StartNew(delegate{
-            });
-        }
+
         #endregion
 
         #region GetExcelCmsBank

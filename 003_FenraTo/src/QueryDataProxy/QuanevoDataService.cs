@@ -4,7 +4,7 @@ namespace FenraTo.QueryDataProxy {
     
     [System.ServiceModel.ServiceContractAttribute(Namespace="", ConfigurationName="QueryDataProxy.QuanevoDataService")]
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    public interface QuanevoDataService {
+    public partial interface QuanevoDataService {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:QuanevoDataService/getDelSharesClList", ReplyAction="urn:QuanevoDataService/getDelSharesClListResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:QuanevoDataService/getDelSharesClListStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]

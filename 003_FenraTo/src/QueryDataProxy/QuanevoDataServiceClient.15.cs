@@ -1,33 +1,5 @@
 namespace FenraTo.QueryDataProxy {
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
-        
-        /// <summary>
-        /// Each method in this class starts the service call on a thread-pool task through
-        /// Task.Factory.StartNew and returns at once. The caller gets no Task, no result and no
-        /// completion signal. Two calls made one after the other may reach the service in either
-        /// order. Code that needs the service's answer, or needs to know the call has finished,
-        /// cannot use these methods.
-        /// </summary>
-        public void CreateXMLfileAsync(byte[] objByte, object userState = null) {
-            // The delegate captures the parameters and "this". Changes the caller makes to a
-            // passed array or object after this method returns may still be seen by the call,
-            // because the call runs later on another thread.
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-                try {
-                    // The call goes through the client's shared Channel. Several of these methods
-                    // can run on that channel at the same time on different threads, so the order
-                    // of requests on the wire is not fixed.
-                    this.Channel.CreateXMLfile(objByte);
-                }
-                catch (System.Exception ex) {
-                    // This catch means a failed call never reaches the caller. A communication
-                    // fault, timeout or service exception is only written to the log under the
-                    // operation name. Nothing is rethrown, so the task always ends without a
-                    // fault, and a caller never sees the error.
-                    Helper.LogEntry.Error("CreateXMLfile", ex);
-                }
-            });
-        }
 
         /// <summary>
         /// Passes all arguments through unchanged. The DateTime keeps the caller's Kind, and no

@@ -12,13 +12,6 @@ namespace FenraTo.QueryDataProxy
 {
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService
     {
-        public void GetClientlisttableAsync(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend, string tcFirmFilter, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew((Action)delegate
-            {
-                GetClientlisttableAsync(tnAngleselection, tnDatasessionid, tcDbfalias, OrderCriteria, tcMainstring, tcSubstring, tcBackend, tcFirmFilter, userState);
-            });
-        }
 
         public void GetCashDerFinPortfolioAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdFinancialstartdate, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, object userState = null)
         {
@@ -27,45 +20,7 @@ namespace FenraTo.QueryDataProxy
                 GetCashDerFinPortfolioAsync(tdStartdate, tdEnddate, tdPoadate, tdFinancialstartdate, tnAngleselection, tcBackend, tcMainstring, tcSubstring, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, userState);
             });
         }
-
-        public void NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew((Action)delegate
-            {
-                NbfcctrlAsync(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode, userState);
-            });
-        }
-        public void IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew((Action)delegate
-            {
-                IVRLogDetailsAsync(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode, userState);
-            });
-        }
-        public void GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew((Action)delegate
-            {
-                GetRolesDetailsAsync(AddRole, EditRole, DeleteRole, userState);
-            });
-        }
-
-        public void getProbableBreakAsync(Model.ShortageDeliveryEntity param, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew((Action)delegate
-            {
-                getProbableBreakAsync(param, userState);
-            });
-        }
-
-        public void getExchProbableBreakAsync(Model.ShortageDeliveryEntity param, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew((Action)delegate
-            {
-                getExchProbableBreakAsync(param, userState);
-            });
-        }
-        public void StockrecoAsync(System.DateTime tdPayindate, int tnAngleselection, System.DateTime tdAuctionPayindate, System.DateTime tdCloseoutdate, object userState)
+        public void StockrecoAsync(System.DateTime tdPayindate, int tnAngleselection, System.DateTime tdAuctionPayindate, System.DateTime tdCloseoutdate, object userState = null)
         {
 
             // Each call gets its own foreground thread rather than a pool task. Because
@@ -126,7 +81,7 @@ namespace FenraTo.QueryDataProxy
             lvThread.Start();
         }
 
-        public void StockrecoBreakupAsync(System.DateTime tdPayindate, int tnAngleselection, string tcClientcode, string tcBranchcode, string tcScripcode, System.DateTime tdAuctionPayindate, System.DateTime tdCloseoutdate, object userState)
+        public void StockrecoBreakupAsync(System.DateTime tdPayindate, int tnAngleselection, string tcClientcode, string tcBranchcode, string tcScripcode, System.DateTime tdAuctionPayindate, System.DateTime tdCloseoutdate, object userState = null)
         {
             // Same threading and error pattern as StockrecoAsync. Only the business-layer and
             // service method called differ.
@@ -170,7 +125,7 @@ namespace FenraTo.QueryDataProxy
             lvThread.Start();
         }
 
-        public void RelRiskFactAsync(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnClitypeusd, int tnProdtypeusd, int tnBdrcodeusd, int tnClicatusd, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdCommoditydate, string tcComFirmnumber, double tnSchemeper, string p_Opt, int tnDelayedpaycharges, int tnDpCharges, System.DateTime tdDpStartdate, System.DateTime tdDpenddate, double tnBentopoolcharge, double tnIntercharge, double tnOffmarket, System.DateTime tdMarketdate, int tnInpercentage, int tnBothside, int tnPerscriponlyonce, string tcDematfilter, int tnExcludepoa, string tcFinancialYear, int tnLoginFirm, int tnSpanchargecode, int tnFuturereceipt, System.DateTime tdSpandate, int tnIgnorecusaaccount, int tnIgnorePoabenefitflag, int tnage, int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreFundedstocks, int tnExcludeSebimtfledgerbalance, object userState)
+        public void RelRiskFactAsync(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnClitypeusd, int tnProdtypeusd, int tnBdrcodeusd, int tnClicatusd, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdCommoditydate, string tcComFirmnumber, double tnSchemeper, string p_Opt, int tnDelayedpaycharges, int tnDpCharges, System.DateTime tdDpStartdate, System.DateTime tdDpenddate, double tnBentopoolcharge, double tnIntercharge, double tnOffmarket, System.DateTime tdMarketdate, int tnInpercentage, int tnBothside, int tnPerscriponlyonce, string tcDematfilter, int tnExcludepoa, string tcFinancialYear, int tnLoginFirm, int tnSpanchargecode, int tnFuturereceipt, System.DateTime tdSpandate, int tnIgnorecusaaccount, int tnIgnorePoabenefitflag, int tnage, int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreFundedstocks, int tnExcludeSebimtfledgerbalance, object userState = null)
         {
             // Same pattern as StockrecoAsync, except that an XML file name is returned alongside
             // the zip result.
@@ -222,7 +177,7 @@ namespace FenraTo.QueryDataProxy
         }
 
         public void RelRiskFactBreakupAsync(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, string tcClientcode, string tcBranchcode, System.DateTime tdCommoditydate, string tcComFirmnumber, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdSpandate, int tnIgnorecusaaccount, int tnAboveage, int tnIgnorePoabenefitflag, System.DateTime tdPoadate, int tnIgnoreFundedstocks,
-            object userState)
+            object userState = null)
         {
             // Same threading and error pattern as RelRiskFactAsync, but no file name is returned.
             var lvThread = new System.Threading.Thread((ThreadStart)delegate
@@ -264,7 +219,7 @@ namespace FenraTo.QueryDataProxy
             lvThread.Start();
         }
 
-        public void GetExchangeDetailsAsync(System.DateTime tdTransactiondate, string OptionName, object userState)
+        public void GetExchangeDetailsAsync(System.DateTime tdTransactiondate, string OptionName, object userState = null)
         {
             // Exchange details, form-assign settings and dates share this shape: a transaction
             // date plus an OptionName selector, a zip result, and a UI-thread completion.
@@ -308,7 +263,7 @@ namespace FenraTo.QueryDataProxy
             lvThread.Start();
         }
 
-        public void getFormAssignSettingAsync(System.DateTime tdTransactiondate, string OptionName, object userState)
+        public void getFormAssignSettingAsync(System.DateTime tdTransactiondate, string OptionName, object userState = null)
         {
             var lvThread = new System.Threading.Thread((ThreadStart)delegate
             {
@@ -346,7 +301,7 @@ namespace FenraTo.QueryDataProxy
 
             lvThread.Start();
         }
-        public void GetDatesAsync(System.DateTime tdTransactiondate, string OptionName, object userState)
+        public void GetDatesAsync(System.DateTime tdTransactiondate, string OptionName, object userState = null)
         {
             // Same pattern as GetExchangeDetailsAsync, routed to GetDates.
             var lvThread = new System.Threading.Thread((ThreadStart)delegate
@@ -385,7 +340,7 @@ namespace FenraTo.QueryDataProxy
             lvThread.Start();
         }
 
-        public void SaveStockLimitFileAsync(string tcFirmnumber, string tcFilename, System.DateTime tdStartdate, object userState)
+        public void SaveStockLimitFileAsync(string tcFirmnumber, string tcFilename, System.DateTime tdStartdate, object userState = null)
         {
             // Unlike the other queries, this one produces a string rather than a zip file, so
             // mResult is typed string.
@@ -436,7 +391,7 @@ namespace FenraTo.QueryDataProxy
             System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode,
             double tnChargeabove, int tnIncludemargin, int tnTransfermodeclearance, int tnIgnoreAdhoc,
             string p_Error, bool tlCallingfromDashBoard, string tcClientcode, int tnIgnorecusaaccount, int tnage, int tnIgnorePOAValuation,
-            int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreCashVarmargin, int tnExcludeSebimtfledgerbalance, object userState)
+            int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreCashVarmargin, int tnExcludeSebimtfledgerbalance, object userState = null)
         {
             // Beyond the zip result, this method also returns an error string, an export file and
             // an export XML file name. All of them are captured for the completion event.

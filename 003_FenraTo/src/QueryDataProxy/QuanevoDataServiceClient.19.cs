@@ -7,7 +7,7 @@ namespace FenraTo.QueryDataProxy
     [GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService
     {
-        public void FillDelayedExchChgAsync(object userState)
+        public void FillDelayedExchChgAsync(object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -46,7 +46,7 @@ namespace FenraTo.QueryDataProxy
 
         }
 
-        public void CreateCriteriaAsync(object userState)
+        public void CreateCriteriaAsync(object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -85,7 +85,7 @@ namespace FenraTo.QueryDataProxy
 
         }
 
-        public void DoWorkAsync(object userState)
+        public void DoWorkAsync(object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;         
@@ -124,7 +124,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
         
-        public void getBrokergeDetailsAsync(object userState)
+        public void getBrokergeDetailsAsync(object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -164,7 +164,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getBrokerageAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcTransactiontype, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string lcFirmFilter, int tnEntireproduct, string tcProductfilter, string lcReportOutput, string OptionType, object userState)
+        public void getBrokerageAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcTransactiontype, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string lcFirmFilter, int tnEntireproduct, string tcProductfilter, string lcReportOutput, string OptionType, object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -204,7 +204,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getDosFileAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcTransactiontype, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string lcFirmFilter, string lcProductFilter, string ctxtFileName, int tnCopies, string gcTelnoFen, string lcReportOutput, bool gcSetupDate, bool gcSetupTime, string lcReportNo, string lcReportSelect, int tnEntireproduct, string tcProductfilter, string OptionType, string tcStartclientname, string tcEndclientname, object userState)
+        public void getDosFileAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcTransactiontype, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string lcFirmFilter, string lcProductFilter, string ctxtFileName, int tnCopies, string gcTelnoFen, string lcReportOutput, bool gcSetupDate, bool gcSetupTime, string lcReportNo, string lcReportSelect, int tnEntireproduct, string tcProductfilter, string OptionType, string tcStartclientname, string tcEndclientname, object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -244,7 +244,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getNbfcExpoAsync(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdMarketdate, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcMainstring, string tcSubstring, object userState)
+        public void getNbfcExpoAsync(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdMarketdate, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcMainstring, string tcSubstring, object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -284,7 +284,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getNbfcDetailsAsync(object userState)
+        public void getNbfcDetailsAsync(object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -324,7 +324,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getDosNbfcFileAsync(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdMarketdate, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcMainstring, string tcSubstring, string p_XmlFileName, string ctxtFileName, int tnCopies, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, object userState)
+        public void getDosNbfcFileAsync(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdMarketdate, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcMainstring, string tcSubstring, string p_XmlFileName, string ctxtFileName, int tnCopies, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -364,7 +364,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getClientlisttableAsync(int tnAngleselection, string lcFilter, object userState)
+        public void getClientlisttableAsync(int tnAngleselection, string lcFilter, object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -404,7 +404,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getBranchwiseExpenseAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcFirmfilter, string tcoptnname, string PreFinancialYear, object userState)
+        public void getBranchwiseExpenseAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcFirmfilter, string tcoptnname, string PreFinancialYear, object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -444,7 +444,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getExpenDetailsAsync(object userState)
+        public void getExpenDetailsAsync(object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -483,7 +483,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getDosBranchExpenAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcFirmfilter, string ctxtFileName, int tnCopies, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, string lcReportType, string PreFinancialYear, object userState)
+        public void getDosBranchExpenAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcFirmfilter, string ctxtFileName, int tnCopies, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, string lcReportType, string PreFinancialYear, object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -523,7 +523,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getCashSegmentCumulAsync(string _OptionType, object userState)
+        public void getCashSegmentCumulAsync(string _OptionType, object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;
@@ -564,7 +564,7 @@ namespace FenraTo.QueryDataProxy
             return;
         }
 
-        public void getCashSegmentDetailsAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireAccounts, string tnReportOutType, bool IncludeCharges, int tnExcludeOptionsbf, object userState)
+        public void getCashSegmentDetailsAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireAccounts, string tnReportOutType, bool IncludeCharges, int tnExcludeOptionsbf, object userState = null)
         {
             QuanevoDataServiceClient obj;
             Exception _Exception = null;

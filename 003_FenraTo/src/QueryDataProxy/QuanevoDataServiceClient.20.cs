@@ -5,7 +5,7 @@ namespace FenraTo.QueryDataProxy {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
         
-        public void getCashPlustTransactionAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, object userState) {
+        public void getCashPlustTransactionAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -32,7 +32,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void getCashSegClientListAsync(int _Angleselection, string _Ordercriteria, string _MainString, string _tcFirmFilter, object userState) {
+        public void getCashSegClientListAsync(int _Angleselection, string _Ordercriteria, string _MainString, string _tcFirmFilter, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -61,7 +61,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void getCashSegmentClientPDFListAsync(int _Angleselection, string _Ordercriteria, string _MainString, string _tcFirmFilter, object userState) {
+        public void getCashSegmentClientPDFListAsync(int _Angleselection, string _Ordercriteria, string _MainString, string _tcFirmFilter, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -90,7 +90,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void getCompanylisttableAsync(int tnAngleselection, string lcFilter, object userState) {
+        public void getCompanylisttableAsync(int tnAngleselection, string lcFilter, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -115,7 +115,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void getGlobalNetPostionDosReportAsync(string ClientCode, Model.CashSegmentClientEntitySC objCashPlusFilterCriteria, Model.CashSegListParam _listParam, string tnReportOutType, object userState) {
+        public void getGlobalNetPostionDosReportAsync(string ClientCode, Model.CashSegmentClientEntitySC objCashPlusFilterCriteria, Model.CashSegListParam _listParam, string tnReportOutType, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -140,7 +140,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void getCashSegmentDosReportAsync(string ClientCode, Model.CashSegmentClientEntitySC objCashSegmentFilterCriteria, Model.CashSegListParam _listParam, System.Collections.Generic.List<Model.getClientlisttable> _ClientList, string vClientListFileName, object userState) {
+        public void getCashSegmentDosReportAsync(string ClientCode, Model.CashSegmentClientEntitySC objCashSegmentFilterCriteria, Model.CashSegListParam _listParam, System.Collections.Generic.List<Model.getClientlisttable> _ClientList, string vClientListFileName, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -166,7 +166,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void getCashSegCostBasisDosReportAsync(string ClientCode, Model.CashSegmentClientEntitySC objCashSegmentFilterCriteria, Model.CashSegListParam _listParam, System.Collections.Generic.List<Model.getClientlisttable> _ClientList, object userState) {
+        public void getCashSegCostBasisDosReportAsync(string ClientCode, Model.CashSegmentClientEntitySC objCashSegmentFilterCriteria, Model.CashSegListParam _listParam, System.Collections.Generic.List<Model.getClientlisttable> _ClientList, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -191,7 +191,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void getCashSegmentCostBasisDetailsAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcClientfilter, string tcSubstring, string tchavingfilter, string tcFirmFilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcProductfilter, int tnShowpendingtrades, object userState) {
+        public void getCashSegmentCostBasisDetailsAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcClientfilter, string tcSubstring, string tchavingfilter, string tcFirmFilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcProductfilter, int tnShowpendingtrades, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -216,7 +216,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void getJobbingDeliveryAsync(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmFilter, string OptType, object userState) {
+        public void getJobbingDeliveryAsync(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmFilter, string OptType, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -241,7 +241,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void derpossummaryAsync(int tnDatasessionid, string tcExchangecode, string tcBooktypecode, int tnVallan, System.DateTime tdTransactiondate, string tcDbfalias, int tnAngleselection, string tcBackend, int tnOnlyfofa, System.DateTime tdFinancedate, int tnExcludebillspan, bool tlFamily, int tnOnlyviolation, double tnViolationamount, string tcOrderdataby, int tnIgnoresubbroker, int tnClienttrades, int tnFoStocks, int tnMarginstock, string tcSettlementfilter, int tnIlliquidpickup, System.DateTime tdIlliquiddate, int tnAllSms, int tnCorporateCollateralfactor, int tnPickupltp, System.DateTime tdMarketdate, object userState) {
+        public void derpossummaryAsync(int tnDatasessionid, string tcExchangecode, string tcBooktypecode, int tnVallan, System.DateTime tdTransactiondate, string tcDbfalias, int tnAngleselection, string tcBackend, int tnOnlyfofa, System.DateTime tdFinancedate, int tnExcludebillspan, bool tlFamily, int tnOnlyviolation, double tnViolationamount, string tcOrderdataby, int tnIgnoresubbroker, int tnClienttrades, int tnFoStocks, int tnMarginstock, string tcSettlementfilter, int tnIlliquidpickup, System.DateTime tdIlliquiddate, int tnAllSms, int tnCorporateCollateralfactor, int tnPickupltp, System.DateTime tdMarketdate, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -268,7 +268,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void OmnenowRisklimitfileAsync(string tcFilepath, string tcDeposxmlfile, string tcVersionnumber, bool tlOmnesysfile, string tcExchangeoperation, int tnIgnoreProvider, object userState) {
+        public void OmnenowRisklimitfileAsync(string tcFilepath, string tcDeposxmlfile, string tcVersionnumber, bool tlOmnesysfile, string tcExchangeoperation, int tnIgnoreProvider, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -295,7 +295,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void DosFONOPLFileCreationAsync(string cZipFileName, string calledFor, int tnCopies, string CompName, string TranDate, string LedgerDate, string Exchange, string OutputFileName, object userState) {
+        public void DosFONOPLFileCreationAsync(string cZipFileName, string calledFor, int tnCopies, string CompName, string TranDate, string LedgerDate, string Exchange, string OutputFileName, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -320,7 +320,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void BillSummaryAsync(string tcBackend, int tnDatasessionid, string tcDbfalias, int tnIncludejv, int tnAngleselection, string tcBillsumfilter, string tcLedgersumfilter, System.DateTime tdLedgerdate, int tnClearbalance, System.DateTime tdTransactiondate, object userState) {
+        public void BillSummaryAsync(string tcBackend, int tnDatasessionid, string tcDbfalias, int tnIncludejv, int tnAngleselection, string tcBillsumfilter, string tcLedgersumfilter, System.DateTime tdLedgerdate, int tnClearbalance, System.DateTime tdTransactiondate, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -347,7 +347,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void DosBillSumFileCreationAsync(string cZipFileName, string calledFor, int tnCopies, string CompName, string TranDate, string LedgerDate, object userState) {
+        public void DosBillSumFileCreationAsync(string cZipFileName, string calledFor, int tnCopies, string CompName, string TranDate, string LedgerDate, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
@@ -372,7 +372,7 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public void getPortfoliopositionAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, string OptType, object userState) {
+        public void getPortfoliopositionAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, string OptType, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;

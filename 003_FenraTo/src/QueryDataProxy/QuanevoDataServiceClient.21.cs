@@ -7,7 +7,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getPortfolioDosFileAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string tcOptionType, string tcCriteria, object userState) {
+        public void getPortfolioDosFileAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string tcOptionType, string tcCriteria, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -39,7 +39,7 @@ namespace FenraTo.QueryDataProxy {
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getExchProductDetailsAsync(System.DateTime tdTransactiondate, object userState) {
+        public void getExchProductDetailsAsync(System.DateTime tdTransactiondate, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -73,7 +73,7 @@ namespace FenraTo.QueryDataProxy {
         /// </summary>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getIntialMarginGridAsync(Model.InitialMarginParam tcInitialMarginParam, object userState) {
+        public void getIntialMarginGridAsync(Model.InitialMarginParam tcInitialMarginParam, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -107,7 +107,7 @@ namespace FenraTo.QueryDataProxy {
         /// </summary>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getIntialMarginClientlistAsync(int _Angleselection, string _Ordercriteria, string _Fostring, string _StartClientCode, string _EndClientCode, string _StartClientName, string _EndClientName, string _ClientFilter, object userState) {
+        public void getIntialMarginClientlistAsync(int _Angleselection, string _Ordercriteria, string _Fostring, string _StartClientCode, string _EndClientCode, string _StartClientName, string _EndClientName, string _ClientFilter, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -141,7 +141,7 @@ namespace FenraTo.QueryDataProxy {
         /// </summary>
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getDosInitialmarginAsync(Model.InitialMarginParam tcInitialMarginParam, string tcfilename, int tncopies, int tnFileType, string OptionTyp, object userState) {
+        public void getDosInitialmarginAsync(Model.InitialMarginParam tcInitialMarginParam, string tcfilename, int tncopies, int tnFileType, string OptionTyp, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -173,7 +173,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getStockLimitVioDosFileAsync(string tcfirmnumber, System.DateTime tdPOAdate, int tnIgnorefirm, string tcNBFCfirmnumber, string txtfilename, int tnCopies, string tcTelnofen, int tnAscenorder, string tcOrderwise, double tnTurnover, string tcOutputType, string tcPoadate, object userState) {
+        public void getStockLimitVioDosFileAsync(string tcfirmnumber, System.DateTime tdPOAdate, int tnIgnorefirm, string tcNBFCfirmnumber, string txtfilename, int tnCopies, string tcTelnofen, int tnAscenorder, string tcOrderwise, double tnTurnover, string tcOutputType, string tcPoadate, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -204,7 +204,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getStockLimitViolationAsync(string tcfirmnumber, System.DateTime tdPOAdate, int tnIgnorefirm, string tcNBFCfirmnumber, int tnAscendingorder, string tcOrderwise, object userState) {
+        public void getStockLimitViolationAsync(string tcfirmnumber, System.DateTime tdPOAdate, int tnIgnorefirm, string tcNBFCfirmnumber, int tnAscendingorder, string tcOrderwise, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -235,7 +235,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getStocklimitMasterAsync(object userState) {
+        public void getStocklimitMasterAsync(object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -266,7 +266,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void GetExchangesAsync(object userState) {
+        public void GetExchangesAsync(object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -297,7 +297,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getSavedSettlementsAsync(object userState) {
+        public void getSavedSettlementsAsync(object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -328,7 +328,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getSelectionDetailsAsync(object userState) {
+        public void getSelectionDetailsAsync(object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -359,7 +359,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getSettlementmasterAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, object userState) {
+        public void getSettlementmasterAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -391,7 +391,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getJVDetailsAsync(string _FilterCriteria, object userState) {
+        public void getJVDetailsAsync(string _FilterCriteria, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -422,7 +422,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getClientInfoAsync(string _Filter, int _AngleSelection, object userState) {
+        public void getClientInfoAsync(string _Filter, int _AngleSelection, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -453,7 +453,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void getBillPrefixAsync(string _MainFilter, string _SubFilter, int _AngleSelection, object userState) {
+        public void getBillPrefixAsync(string _MainFilter, string _SubFilter, int _AngleSelection, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -484,7 +484,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void ExecuteProceduresAsync(Model.BillDataGenerationEntity objBillDataGenerationEntity, object userState) {
+        public void ExecuteProceduresAsync(Model.BillDataGenerationEntity objBillDataGenerationEntity, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -515,7 +515,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void Execute_ContractNumberAsync(System.Collections.Generic.List<Model.BillDataGenerationEntity> objBillDataGenerationEntity, object userState) {
+        public void Execute_ContractNumberAsync(System.Collections.Generic.List<Model.BillDataGenerationEntity> objBillDataGenerationEntity, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -545,7 +545,7 @@ namespace FenraTo.QueryDataProxy {
 
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void ValidateBillDataGenerationAsync(Model.BillDataGenerationEntity _objBillDataGenerationEntity, object userState) {
+        public void ValidateBillDataGenerationAsync(Model.BillDataGenerationEntity _objBillDataGenerationEntity, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -576,7 +576,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void GlobalBillDataGenerationAsync(System.Collections.Generic.List<Model.BillDataGenerationEntity> _objBillDataGenerationEntity, object userState) {
+        public void GlobalBillDataGenerationAsync(System.Collections.Generic.List<Model.BillDataGenerationEntity> _objBillDataGenerationEntity, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;
@@ -607,7 +607,7 @@ namespace FenraTo.QueryDataProxy {
         
         [global::System.Diagnostics.DebuggerStepThroughAttribute()]
         [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-        public void CreateXMLfileAsync(byte[] objByte, object userState) {
+        public void CreateXMLfileAsync(byte[] objByte, object userState = null) {
             Task.Factory.StartNew(() =>
             {
                 System.Exception _Exception = null;

@@ -13,7 +13,7 @@ namespace FenraTo.QueryDataProxy
         /// Runs on a thread-pool thread and returns at once. Failures never propagate to the
         /// caller; they reach the getTurnovrClientCompleted handler through the event args' Error.
         /// </summary>
-        public void getTurnovrClientAsync(int tnAngleselection, string tcOrdercriteria, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, string lcFilter, object userState) {
+        public void getTurnovrClientAsync(int tnAngleselection, string tcOrdercriteria, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, string lcFilter, object userState = null) {
             // Parameters are captured by the closure. For reference types such as the filter
             // strings, the values read are those current when the work item runs.
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
@@ -72,7 +72,7 @@ namespace FenraTo.QueryDataProxy
         /// The result is a list of zip files plus an output type. Both are delivered together in
         /// the completion args.
         /// </summary>
-        public void getDosClientTurnplusbrokAsync(Model.ModTurnoverSC _Turnover, string tcfilename, int tncopies, int tnFileType, string OptionTyp, object userState)
+        public void getDosClientTurnplusbrokAsync(Model.ModTurnoverSC _Turnover, string tcfilename, int tncopies, int tnFileType, string OptionTyp, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -118,7 +118,7 @@ namespace FenraTo.QueryDataProxy
         /// Both dates are passed through as given. Any check on the relation between transaction
         /// date and market date happens below this wrapper.
         /// </summary>
-        public void getActualsettlementofclfundAsync(System.DateTime dTransactionDate, System.DateTime dMarketDate, object userState)
+        public void getActualsettlementofclfundAsync(System.DateTime dTransactionDate, System.DateTime dMarketDate, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -154,7 +154,7 @@ namespace FenraTo.QueryDataProxy
         /// This is a save operation, not a query. The string result is whatever the save returns,
         /// and it is null if the call threw.
         /// </summary>
-        public void SaveUpdateActualsettlementofclFundAsync(Model.ActualSettlementReportParam mdataParam, object userState)
+        public void SaveUpdateActualsettlementofclFundAsync(Model.ActualSettlementReportParam mdataParam, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -188,7 +188,7 @@ namespace FenraTo.QueryDataProxy
             });
         }
 
-        public void getDateforFundAndSecurityAsync(System.DateTime dTransactionDate, object userState)
+        public void getDateforFundAndSecurityAsync(System.DateTime dTransactionDate, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -223,7 +223,7 @@ namespace FenraTo.QueryDataProxy
         /// <summary>
         /// OptType is forwarded unchanged to both paths. This wrapper applies no validation to it.
         /// </summary>
-        public void getActualprofitlossAsync(Model.ModTurnoverSC _ActualprofitlossParam, string OptType, object userState)
+        public void getActualprofitlossAsync(Model.ModTurnoverSC _ActualprofitlossParam, string OptType, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -259,7 +259,7 @@ namespace FenraTo.QueryDataProxy
         /// The file result and the output type travel together in the completion args. On failure
         /// the output type remains an empty string.
         /// </summary>
-        public void getDosActualprofitlossAsync(Model.ModTurnoverSC _ActualprofitlossParam, string tcfilename, int tncopies, int tnFileType, string OptType, object userState)
+        public void getDosActualprofitlossAsync(Model.ModTurnoverSC _ActualprofitlossParam, string tcfilename, int tncopies, int tnFileType, string OptType, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -300,7 +300,7 @@ namespace FenraTo.QueryDataProxy
         /// The int "Entire…" arguments come paired with filter strings. Both are forwarded as
         /// given; how each pair is interpreted is left to the called layer.
         /// </summary>
-        public void getStockAgeingAsync(int tnEntireexchange, string tcExchange, System.DateTime tdHoldingdate, string tcBeneficiaryfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate, object userState)
+        public void getStockAgeingAsync(int tnEntireexchange, string tcExchange, System.DateTime tdHoldingdate, string tcBeneficiaryfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -336,7 +336,7 @@ namespace FenraTo.QueryDataProxy
         /// Here p_OutputType is an input parameter and is not returned. The completion args carry
         /// only the zip result, unlike the other DOS-file methods.
         /// </summary>
-        public void getStockAgeingDosfileAsync(int tnEntireexchange, string tcExchange, System.DateTime tdTransactiondate, string tcBeneficiaryfilter, string tcFileName, int tnCopies, string p_OutputType, string tcBendpcodefilter, bool RunDate, bool RunTime, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate, object userState)
+        public void getStockAgeingDosfileAsync(int tnEntireexchange, string tcExchange, System.DateTime tdTransactiondate, string tcBeneficiaryfilter, string tcFileName, int tnCopies, string p_OutputType, string tcBendpcodefilter, bool RunDate, bool RunTime, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -413,7 +413,7 @@ namespace FenraTo.QueryDataProxy
         /// Only the angle selection and the holding-upto date are sent. The same business class
         /// also serves the DOS valuation export below.
         /// </summary>
-        public void getStockValuationAsync(int tnAngleselection, System.DateTime tdHoldingupto, object userState)
+        public void getStockValuationAsync(int tnAngleselection, System.DateTime tdHoldingupto, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -449,7 +449,7 @@ namespace FenraTo.QueryDataProxy
         /// tcReportOutput is an input. p_OutputType is produced by the call, and both paths fill
         /// it.
         /// </summary>
-        public void getDosStockValuationAsync(int tnAngleselection, System.DateTime tdHoldingupto, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, object userState)
+        public void getDosStockValuationAsync(int tnAngleselection, System.DateTime tdHoldingupto, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -488,7 +488,7 @@ namespace FenraTo.QueryDataProxy
         /// The client list and its file name are forwarded as given. An empty or null list is not
         /// checked here.
         /// </summary>
-        public void getBillSummaryDosReportAsync(string ClientCode, Model.CashSegmentClientEntitySC objCashSegmentFilterCriteria, Model.CashSegListParam _listParam, List<Model.getClientlisttable> _ClientList, string vClientListFileName, object userState)
+        public void getBillSummaryDosReportAsync(string ClientCode, Model.CashSegmentClientEntitySC objCashSegmentFilterCriteria, Model.CashSegListParam _listParam, List<Model.getClientlisttable> _ClientList, string vClientListFileName, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -529,7 +529,7 @@ namespace FenraTo.QueryDataProxy
         /// The Startvallan/Endvallan pair bounds a range, and both ends are forwarded unchanged. A
         /// reversed range is not rejected here.
         /// </summary>
-        public void getBillsummaryInformationAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartvallan, int tnEndvallan, string MainString, System.DateTime tdStartDate, System.DateTime tdEndDate, string OptionType, object userState)
+        public void getBillsummaryInformationAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartvallan, int tnEndvallan, string MainString, System.DateTime tdStartDate, System.DateTime tdEndDate, string OptionType, object userState = null)
         {
             System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -566,7 +566,7 @@ namespace FenraTo.QueryDataProxy
         /// <summary>
         /// This maps to getDematClientList in two-tier mode and to getDematClientLst remotely.
         /// </summary>
-        public void getDematClientLstAsync(int _Angleselection, string _Ordercriteria, string _Mainstring, string _Substring, object userState)
+        public void getDematClientLstAsync(int _Angleselection, string _Ordercriteria, string _Mainstring, string _Substring, object userState = null)
         {
              // The demat client, company and scrip lookups all run through
              // bllNotionalProfitLossDer in two-tier mode.
@@ -604,7 +604,7 @@ namespace FenraTo.QueryDataProxy
         /// This is a lookup list filtered by _Substring. An empty substring is passed through as
         /// is.
         /// </summary>
-        public void getCompanyListAsync(int _Angleselection, string _Substring, object userState)
+        public void getCompanyListAsync(int _Angleselection, string _Substring, object userState = null)
         {
              System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -640,7 +640,7 @@ namespace FenraTo.QueryDataProxy
         /// tcClientorScrip is forwarded unchanged. Which of its values select client or scrip data
         /// is decided by the called layer.
         /// </summary>
-        public void getScripMasterAsync(string tcMainString, string tcClientorScrip, object userState)
+        public void getScripMasterAsync(string tcMainString, string tcClientorScrip, object userState = null)
         {
              System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {
@@ -676,7 +676,7 @@ namespace FenraTo.QueryDataProxy
         /// tnPickupLtp and tnProductbreakup are int switches passed straight through. Their meaning
         /// is defined by the called layer.
         /// </summary>
-        public void getDematpluspledgeholdingAsync(int tnAngleselection, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcStartclientnamefilter, string tcEndclientnamefilter, string tcStartclientcode, string tcEndclientcode, int tnPickupLtp, System.DateTime tdMarketdate, int tnProductbreakup, object userState)
+        public void getDematpluspledgeholdingAsync(int tnAngleselection, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcStartclientnamefilter, string tcEndclientnamefilter, string tcStartclientcode, string tcEndclientcode, int tnPickupLtp, System.DateTime tdMarketdate, int tnProductbreakup, object userState = null)
         {
              System.Threading.ThreadPool.QueueUserWorkItem(o =>
             {

@@ -19,7 +19,7 @@ namespace FenraTo.QueryDataProxy
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<FenraTo.QueryDataProxy.QuanevoDataService>, FenraTo.QueryDataProxy.QuanevoDataService
     {
-        public void getShareIODematDosFileAsync(string Clientcodes, NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria, object userState)
+        public void getShareIODematDosFileAsync(string Clientcodes, NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -44,7 +44,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.getShareIODematDosFileCompleted != null) this.getShareIODematDosFileCompleted(this, new getShareIODematDosFileCompletedEventArgs(new object[] { _Result }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void getPoolDetailsAsync(Model.PoolDetailsparam param, object userState)
+        public void getPoolDetailsAsync(Model.PoolDetailsparam param, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -94,7 +94,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.DOSPoolDetailsCompleted != null) this.DOSPoolDetailsCompleted(this, new DOSPoolDetailsCompletedEventArgs(new object[] { _Result }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void getCashBankRefreshAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear, object userState)
+        public void getCashBankRefreshAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -119,7 +119,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.getCashBankRefreshCompleted != null) this.getCashBankRefreshCompleted(this, new getCashBankRefreshCompletedEventArgs(new object[] { _Result }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void getCBankSummaryDosAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, string tcBranchcode, int tnProductcode, string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string tcCashbankName, int tncopgReportoutput, int tnEntireexchange, int tnEntirebranch, string TelnoFen, int tnEntFirm, string Firmname, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcproductDisp, string tcPrOption, object userState)
+        public void getCBankSummaryDosAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, string tcBranchcode, int tnProductcode, string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string tcCashbankName, int tncopgReportoutput, int tnEntireexchange, int tnEntirebranch, string TelnoFen, int tnEntFirm, string Firmname, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcproductDisp, string tcPrOption, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -145,7 +145,7 @@ namespace FenraTo.QueryDataProxy
             }))).Start();
         }
 
-        public void getCashBankSummarySCAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcOption, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter,  int tnEntireexchange, string TelnoFen, string tcCashbankName, int tnEntFirm, string Firmname, string p_XmlFileName, int tnCopies, string tcproductDisp, int tncopgReportoutput,string PreFinancialYear, object userState)
+        public void getCashBankSummarySCAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcOption, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter,  int tnEntireexchange, string TelnoFen, string tcCashbankName, int tnEntFirm, string Firmname, string p_XmlFileName, int tnCopies, string tcproductDisp, int tncopgReportoutput,string PreFinancialYear, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -174,7 +174,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.getCashBankSummarySCCompleted != null) this.getCashBankSummarySCCompleted(this, new getCashBankSummarySCCompletedEventArgs(new object[] { _Result, p_OutputType }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void getNotionalTransferAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcRcbdlfile, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, System.DateTime tdExecutiondate, string tcFiletype, object userState)
+        public void getNotionalTransferAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcRcbdlfile, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, System.DateTime tdExecutiondate, string tcFiletype, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -200,7 +200,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.getNotionalTransferCompleted != null) this.getNotionalTransferCompleted(this, new getNotionalTransferCompletedEventArgs(new object[] { _Result, tcFiletoimport }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void getNotionalTransferDosFileAsync(string tcDepository, string tcAddress, string tcDpId, string tcFileName, string tcExchange, string tcBookType, int tnSettlement, string tcCMBPID, System.DateTime tdExecutionDate, string tcOutputFileName, int tnNoOfCopies, int tnExtraBlankLine, string tcAction, object userState)
+        public void getNotionalTransferDosFileAsync(string tcDepository, string tcAddress, string tcDpId, string tcFileName, string tcExchange, string tcBookType, int tnSettlement, string tcCMBPID, System.DateTime tdExecutionDate, string tcOutputFileName, int tnNoOfCopies, int tnExtraBlankLine, string tcAction, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -225,7 +225,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.getNotionalTransferDosFileCompleted != null) this.getNotionalTransferDosFileCompleted(this, new getNotionalTransferDosFileCompletedEventArgs(new object[] { _Result }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void ExportNotionalTransferAsync(string tcXmlfile, System.DateTime tdExecutiondate, int tnDirectexport, int tnTransnet, int tnSettlementPocket, string tcDepository, string tcOperation, string tcExchangecode, int tnSettlement, string tcGroupCode, string tcDpCode, string tcFiletoimport, object userState)
+        public void ExportNotionalTransferAsync(string tcXmlfile, System.DateTime tdExecutiondate, int tnDirectexport, int tnTransnet, int tnSettlementPocket, string tcDepository, string tcOperation, string tcExchangecode, int tnSettlement, string tcGroupCode, string tcDpCode, string tcFiletoimport, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -251,7 +251,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.ExportNotionalTransferCompleted != null) this.ExportNotionalTransferCompleted(this, new ExportNotionalTransferCompletedEventArgs(new object[] { _Result, vFileDetail }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void getPOAtoNBFCExportAsync(string tcCertificatesubject, string tcDpcode, int tnDirectexport, string tcFilepath, string tcBentopoolXmlfile, System.DateTime tdExecutiondate, int tnEdpmversion, int tnSpeedeexport, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, string tcDepository, string tcTransfercriteria, string tcInstructiontype, int tnFreezerecords, object userState)
+        public void getPOAtoNBFCExportAsync(string tcCertificatesubject, string tcDpcode, int tnDirectexport, string tcFilepath, string tcBentopoolXmlfile, System.DateTime tdExecutiondate, int tnEdpmversion, int tnSpeedeexport, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, string tcDepository, string tcTransfercriteria, string tcInstructiontype, int tnFreezerecords, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -276,7 +276,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.getPOAtoNBFCExportCompleted != null) this.getPOAtoNBFCExportCompleted(this, new getPOAtoNBFCExportCompletedEventArgs(new object[] { _Result }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void ExportDeliveryPositionAsync(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, string tcFiletoimport, System.DateTime tdTransDate, object userState)
+        public void ExportDeliveryPositionAsync(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, string tcFiletoimport, System.DateTime tdTransDate, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -301,7 +301,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.ExportDeliveryPositionCompleted != null) this.ExportDeliveryPositionCompleted(this, new ExportDeliveryPositionCompletedEventArgs(new object[] { _Result }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void GetDpNameAsync(object userState)
+        public void GetDpNameAsync(object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -327,7 +327,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.GetDpNameCompleted != null) this.GetDpNameCompleted(this, new GetDpNameCompletedEventArgs(new object[] { _Result }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void RoleCheckforDelPosAsync(string AddRole, string EditRole, string DeleteRole, object userState)
+        public void RoleCheckforDelPosAsync(string AddRole, string EditRole, string DeleteRole, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -354,7 +354,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.RoleCheckforDelPosCompleted != null) this.RoleCheckforDelPosCompleted(this, new RoleCheckforDelPosCompletedEventArgs(new object[] { _Result, RoleButton }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void GetPledgeDetailsAsync(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, object userState)
+        public void GetPledgeDetailsAsync(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {
@@ -379,7 +379,7 @@ namespace FenraTo.QueryDataProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => { if (this.GetPledgeDetailsCompleted != null) this.GetPledgeDetailsCompleted(this, new GetPledgeDetailsCompletedEventArgs(new object[] { _Result }, _Exception, false, userState)); }));
             }))).Start();
         }
-        public void ExportEarlyPayinAsync(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnActualpayin, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, string tcFiletoimport, System.DateTime tdPreviousexecutiondate, bool tlPrincipaltoearlypayin, string tcTransfercriteria, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, int tnEasiformat, int tnDailyscripmaster, System.DateTime tdTransactiondate, object userState)
+        public void ExportEarlyPayinAsync(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnActualpayin, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, string tcFiletoimport, System.DateTime tdPreviousexecutiondate, bool tlPrincipaltoearlypayin, string tcTransfercriteria, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, int tnEasiformat, int tnDailyscripmaster, System.DateTime tdTransactiondate, object userState = null)
         {
             new System.Threading.Thread(((Action)(() =>
             {

@@ -8,7 +8,7 @@ namespace FenraTo.QueryDataProxy {
         /// Fetches a notional file by name and reports it through GetNotionalfileCompleted. The
         /// string result is null whenever an exception was captured.
         /// </summary>
-        public void GetNotionalfileAsync(string filename, object userState) {
+        public void GetNotionalfileAsync(string filename, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             string mResult = null;
@@ -52,7 +52,7 @@ namespace FenraTo.QueryDataProxy {
         /// Builds the collateral statement and returns it as a zip file object. All filter, range
         /// and paging arguments are passed through unchanged, in the same order, to both tiers.
         /// </summary>
-        public void getCollateralStatementAsync(int tnAngleselection, string tcClientfilter, string tcStartclientname, string tcEndclientname, System.DateTime tdStartTransactiondate, System.DateTime tdEndTransactiondate, string tcStatus, string tcExchangecode, string tcStartclientcode, string tcEndclientcode, string tcFileName, int tnNoOfCopies, int tnPageSkip, string tcReportselect, object userState) {
+        public void getCollateralStatementAsync(int tnAngleselection, string tcClientfilter, string tcStartclientname, string tcEndclientname, System.DateTime tdStartTransactiondate, System.DateTime tdEndTransactiondate, string tcStatus, string tcExchangecode, string tcStartclientcode, string tcEndclientcode, string tcFileName, int tnNoOfCopies, int tnPageSkip, string tcReportselect, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             // Stays null if either call throws, so handlers should check Error before using
@@ -84,7 +84,7 @@ namespace FenraTo.QueryDataProxy {
         /// service signatures position for position, because many neighbouring parameters share a
         /// type and a swap would still compile.
         /// </summary>
-        public void getDerBillBreakupAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, string tcProductfilter, string tcScripfilter, int tnExcludeOptionsbf, object userState) {
+        public void getDerBillBreakupAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, string tcProductfilter, string tcScripfilter, int tnExcludeOptionsbf, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -112,7 +112,7 @@ namespace FenraTo.QueryDataProxy {
         /// Builds the journal account split for a date range and firm filter, and returns it as a
         /// zip file object.
         /// </summary>
-        public void getJournalacctbifurAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, string tcMainstring, string tcFirmfilter, string tcGroupcode, object userState) {
+        public void getJournalacctbifurAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, string tcMainstring, string tcFirmfilter, string tcGroupcode, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -140,7 +140,7 @@ namespace FenraTo.QueryDataProxy {
         /// Returns account addresses as a single string. Both tiers receive the main string and the
         /// account filter unchanged.
         /// </summary>
-        public void getAccountaddressAsync(string tcMainstring, string tcAccountFilter, object userState) {
+        public void getAccountaddressAsync(string tcMainstring, string tcAccountFilter, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             string mResult = null;
@@ -168,7 +168,7 @@ namespace FenraTo.QueryDataProxy {
         /// Requests the margin-funding client list for the given client model. The model object
         /// goes to the business layer in two-tier mode, or is sent to the service otherwise.
         /// </summary>
-        public void getSEBIMTFClientlistAsync(Model.ModClientlist _Client, object userState) {
+        public void getSEBIMTFClientlistAsync(Model.ModClientlist _Client, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -195,7 +195,7 @@ namespace FenraTo.QueryDataProxy {
         /// <summary>
         /// Produces the margin-funding client report from the turnover parameter model.
         /// </summary>
-        public void SebimtfclientreportAsync(Model.ModTurnoverSC _param, object userState) {
+        public void SebimtfclientreportAsync(Model.ModTurnoverSC _param, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -222,7 +222,7 @@ namespace FenraTo.QueryDataProxy {
         /// Runs the margin-funding trade transfer between the normal and square-off book types and
         /// settlements, including the T1 pair. The argument order is the same in both tiers.
         /// </summary>
-        public void SebimtfSaudaOthtransferAsync(int tnProductcode, string tcProducttype, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSqExchangecode, string tcSqbooktypcode, int tnSqsettlement, int tnIgnoremargincheck, int tnSebimtfinboth, string tcT1Booktypecode, int tnT1Settlement, string tcT1Sqbooktypcode, int tnT1Sqsettlement, object userState) {
+        public void SebimtfSaudaOthtransferAsync(int tnProductcode, string tcProducttype, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSqExchangecode, string tcSqbooktypcode, int tnSqsettlement, int tnIgnoremargincheck, int tnSebimtfinboth, string tcT1Booktypecode, int tnT1Settlement, string tcT1Sqbooktypcode, int tnT1Sqsettlement, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -254,7 +254,7 @@ namespace FenraTo.QueryDataProxy {
         /// to it must be made in the business layer, the service contract and both calls here
         /// together.
         /// </summary>
-        public void SaveSebimtfSaudaothertransferAsync(int tnProductcode, string tcSebimtfxmlfile, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSqExchangecode, string tcSqbooktypcode, int tnSqsettlement, System.DateTime tdTransactiondate, int tnIgnoremargincheck, string tcProducttype, string tcCashsettlementfilter, bool tnSaveNormalTrade, System.DateTime tdPreviousdate, System.DateTime tdBankpreviousdate, int tnClearBalance, System.DateTime tdFinancedate, int tnIncludefo, int tnApplyelmonNormalstk, System.DateTime tdVardate, int tnIncludenormalstk, int tnIncludemarginac, System.DateTime tdSqoffdate, System.DateTime tdGlobalstartdate, System.DateTime tdFundedstockdate, System.DateTime tdSpandate, int tnIncludemarginbenstocks, System.DateTime tdPoadate, string tcSebimtfMainxmlfile, int tnStopfurthertransfer, int tnIncludenoneligible, string tcVoucherseries, System.DateTime tdVoucherdate, string tcNarration1, string tcNarration2, string tcNarration3, string tcNarration4, string tcSeriestag, string tcOffsettaccount, int tnSqoffsebimtffirst, int tnFundedstockatcost, int tnSebimtfinbothexchng, int tnIgnoreIntradayTrades, int tnMarksebimtffirst, int tnIncluderepledge, int tnCtclDefaultSquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1Sqbooktypcode, int tnT1Sqsettlement, object userState) {
+        public void SaveSebimtfSaudaothertransferAsync(int tnProductcode, string tcSebimtfxmlfile, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSqExchangecode, string tcSqbooktypcode, int tnSqsettlement, System.DateTime tdTransactiondate, int tnIgnoremargincheck, string tcProducttype, string tcCashsettlementfilter, bool tnSaveNormalTrade, System.DateTime tdPreviousdate, System.DateTime tdBankpreviousdate, int tnClearBalance, System.DateTime tdFinancedate, int tnIncludefo, int tnApplyelmonNormalstk, System.DateTime tdVardate, int tnIncludenormalstk, int tnIncludemarginac, System.DateTime tdSqoffdate, System.DateTime tdGlobalstartdate, System.DateTime tdFundedstockdate, System.DateTime tdSpandate, int tnIncludemarginbenstocks, System.DateTime tdPoadate, string tcSebimtfMainxmlfile, int tnStopfurthertransfer, int tnIncludenoneligible, string tcVoucherseries, System.DateTime tdVoucherdate, string tcNarration1, string tcNarration2, string tcNarration3, string tcNarration4, string tcSeriestag, string tcOffsettaccount, int tnSqoffsebimtffirst, int tnFundedstockatcost, int tnSebimtfinbothexchng, int tnIgnoreIntradayTrades, int tnMarksebimtffirst, int tnIncluderepledge, int tnCtclDefaultSquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1Sqbooktypcode, int tnT1Sqsettlement, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -281,7 +281,7 @@ namespace FenraTo.QueryDataProxy {
         /// Computes the margin-funding trade transfer for the given transaction, finance, VaR,
         /// square-off and related dates, and returns the output as a zip file object.
         /// </summary>
-        public void SebimtfSaudatransferAsync(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, System.DateTime tdPreviousdate, System.DateTime tdBankpreviousdate, int tnClearBalance, System.DateTime tdFinancedate, int tnIncludefo, int tnApplyelmonNormalstk, System.DateTime tdVardate, int tnIncludenormalstk, int tnIncludemarginac, System.DateTime tdSqoffdate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSqExchangecode, string tcSqbooktypcode, int tnSqsettlement, System.DateTime tdGlobalstartdate, System.DateTime tdFundedstockdate, System.DateTime tdSpandate, int tnIncludemarginbenstocks, System.DateTime tdPoadate, int tnIncludenoneligible, int tnFundedstockatcost, int tnMarksebimtffirst, int tnSebimtfinbothexchng, int tnIncluderepledge, int tnCtclDefaultSquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1Sqbooktypcode, int tnT1Sqsettlement, object userState) {
+        public void SebimtfSaudatransferAsync(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, System.DateTime tdPreviousdate, System.DateTime tdBankpreviousdate, int tnClearBalance, System.DateTime tdFinancedate, int tnIncludefo, int tnApplyelmonNormalstk, System.DateTime tdVardate, int tnIncludenormalstk, int tnIncludemarginac, System.DateTime tdSqoffdate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSqExchangecode, string tcSqbooktypcode, int tnSqsettlement, System.DateTime tdGlobalstartdate, System.DateTime tdFundedstockdate, System.DateTime tdSpandate, int tnIncludemarginbenstocks, System.DateTime tdPoadate, int tnIncludenoneligible, int tnFundedstockatcost, int tnMarksebimtffirst, int tnSebimtfinbothexchng, int tnIncluderepledge, int tnCtclDefaultSquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1Sqbooktypcode, int tnT1Sqsettlement, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -308,7 +308,7 @@ namespace FenraTo.QueryDataProxy {
         /// <summary>
         /// Returns e-mail parameters for one client code. The result is null if the call throws.
         /// </summary>
-        public void GetClientEmailDetailsAsync(string cClientCode, object userState) {
+        public void GetClientEmailDetailsAsync(string cClientCode, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             Model.EmailParameter mResult = null;
@@ -336,7 +336,7 @@ namespace FenraTo.QueryDataProxy {
         /// Exports beneficiary account data for a date range and exchange. Both date arguments,
         /// tdenddate and tcEndDate, are forwarded separately in their own positions.
         /// </summary>
-        public void getbenaccountAsync(System.DateTime tdStartdate, System.DateTime tdenddate, int tnPledgetminus1, string tcExchangeOperation, int tnIncludeOwnPoaccount, string lcFileName, int tnNewFormat, string tcExchangecode, System.DateTime tcEndDate, int tnIgnoreRemissier, int tnSingleproaccount, object userState) {
+        public void getbenaccountAsync(System.DateTime tdStartdate, System.DateTime tdenddate, int tnPledgetminus1, string tcExchangeOperation, int tnIncludeOwnPoaccount, string lcFileName, int tnNewFormat, string tcExchangecode, System.DateTime tcEndDate, int tnIgnoreRemissier, int tnSingleproaccount, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
@@ -364,7 +364,7 @@ namespace FenraTo.QueryDataProxy {
         /// Exports a beneficiary file. Unlike the other wrappers here, it also returns the export
         /// file name through an out parameter.
         /// </summary>
-        public void getbenfilexportAsync(string tcFilepath, string tcxmlfilename, System.DateTime dtstartdate, string tcOperation, string tcExchangecode, int tnOldformat, string lcFileName, object userState) {
+        public void getbenfilexportAsync(string tcFilepath, string tcxmlfilename, System.DateTime dtstartdate, string tcOperation, string tcExchangecode, int tnOldformat, string lcFileName, object userState = null) {
             QuanevoDataServiceClient client = this;
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;

@@ -13,7 +13,7 @@ namespace FenraTo.QueryDataProxy {
         /// business layer or the service returns. Only the completion event is deferred, queued to
         /// the WPF dispatcher. Every other method in this class follows the same pattern.
         /// </summary>
-        public void getregofsecAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, int tnAngleselection, string tcFirmfilter, string tcoptname, int tnEntireProduct, string tcProductfilter, object userState) {
+        public void getregofsecAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, int tnAngleselection, string tcFirmfilter, string tcoptname, int tnEntireProduct, string tcProductfilter, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -68,7 +68,7 @@ namespace FenraTo.QueryDataProxy {
         /// Builds a cumulative position result from the supplied XML text and option type. The XML
         /// is passed as a string and not parsed here.
         /// </summary>
-        public void getGlobalposaddAsync(string tcXmlfile, string OptionType, object userState) {
+        public void getGlobalposaddAsync(string tcXmlfile, string OptionType, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -102,7 +102,7 @@ namespace FenraTo.QueryDataProxy {
         /// reaches the business layer directly. In remote mode it is serialised by WCF, so changes
         /// the callee makes to it are not seen by the caller.
         /// </summary>
-        public void GetDashBoardSelectionCriteriaAsync(Model.modDashBoard vDashBoardCriteria, System.DateTime dTransactiondate, object userState) {
+        public void GetDashBoardSelectionCriteriaAsync(Model.modDashBoard vDashBoardCriteria, System.DateTime dTransactiondate, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -134,7 +134,7 @@ namespace FenraTo.QueryDataProxy {
         /// Returns a single zip result. The angle selection, order criteria and filter strings are
         /// forwarded unchanged to both paths.
         /// </summary>
-        public void GetDashBoradClientListTableAsync(int nAngleSelection, string cOrderCriteria, string cMainString, string cSubString, object userState) {
+        public void GetDashBoradClientListTableAsync(int nAngleSelection, string cOrderCriteria, string cMainString, string cSubString, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -166,7 +166,7 @@ namespace FenraTo.QueryDataProxy {
         /// Looks up client details by code. Optype is forwarded unchanged, so its accepted values
         /// are defined by the business layer.
         /// </summary>
-        public void GetClientInformationAsync(string vClientCode, string Optype, object userState) {
+        public void GetClientInformationAsync(string vClientCode, string Optype, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -198,7 +198,7 @@ namespace FenraTo.QueryDataProxy {
         /// Fetches client images for the client, firm number and BOID. On failure the handler
         /// receives a null result and the exception.
         /// </summary>
-        public void GetClientImagesAsync(string vClientCode, int vFirmNo, string vDpBoid, string vSoftwareType, object userState) {
+        public void GetClientImagesAsync(string vClientCode, int vFirmNo, string vDpBoid, string vSoftwareType, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -230,7 +230,7 @@ namespace FenraTo.QueryDataProxy {
         /// Fetches client notes. This uses the same single-result pattern as the other dashboard
         /// lookups.
         /// </summary>
-        public void GetClientNotesAsync(string vClientCode, string vSoftwareType, object userState) {
+        public void GetClientNotesAsync(string vClientCode, string vSoftwareType, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -263,7 +263,7 @@ namespace FenraTo.QueryDataProxy {
         /// result and starts as an empty string. If the call fails before setting it, handlers
         /// therefore see an empty string, not null.
         /// </summary>
-        public void DPClientWiseHoldingAsync(System.DateTime p_HoldingDate, System.DateTime p_ClosingDate, string p_FromClientCode, string p_ToClientCode, string p_FinYear, bool p_Ledgerbal, bool p_NoHolding, bool IsNSDL, int vFirmNumber, string vDp_ID, string p_cBoidMultiple, object userState) {
+        public void DPClientWiseHoldingAsync(System.DateTime p_HoldingDate, System.DateTime p_ClosingDate, string p_FromClientCode, string p_ToClientCode, string p_FinYear, bool p_Ledgerbal, bool p_NoHolding, bool IsNSDL, int vFirmNumber, string vDp_ID, string p_cBoidMultiple, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -302,7 +302,7 @@ namespace FenraTo.QueryDataProxy {
         /// <summary>
         /// Returns a string result plus a closing date through the out or ref parameter.
         /// </summary>
-        public void GetCDSLClosingDate22Async(object userState) {
+        public void GetCDSLClosingDate22Async(object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             string mResult;
@@ -342,7 +342,7 @@ namespace FenraTo.QueryDataProxy {
         /// Transaction report over a date range and client range. vError is returned alongside the
         /// zip result, as with the holding report.
         /// </summary>
-        public void DPClientWiseTransactionAsync(System.DateTime p_FromTransactionDate, System.DateTime p_ToTransactionDate, string p_FromClientCode, string p_ToClientCode, int p_SortOrder, string p_FinYear, bool p_HoldingLedgerbal, bool p_NoHolding, bool IsNSDL, int vFirmNumber, string vDp_ID, object userState) {
+        public void DPClientWiseTransactionAsync(System.DateTime p_FromTransactionDate, System.DateTime p_ToTransactionDate, string p_FromClientCode, string p_ToClientCode, int p_SortOrder, string p_FinYear, bool p_HoldingLedgerbal, bool p_NoHolding, bool IsNSDL, int vFirmNumber, string vDp_ID, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -378,7 +378,7 @@ namespace FenraTo.QueryDataProxy {
         /// p_SortOrder is a long here, whereas the transaction report takes an int. It goes to both
         /// paths as given.
         /// </summary>
-        public void DPClientWiseLedgerAsync(System.DateTime p_FromTransactionDate, System.DateTime p_ToTransactionDate, string p_FromClientCode, string p_ToClientCode, long p_SortOrder, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, object userState) {
+        public void DPClientWiseLedgerAsync(System.DateTime p_FromTransactionDate, System.DateTime p_ToTransactionDate, string p_FromClientCode, string p_ToClientCode, long p_SortOrder, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -413,7 +413,7 @@ namespace FenraTo.QueryDataProxy {
         /// Instruction report filtered by client, date range, slip range, settlement and
         /// instruction type. Results are the zip file and error text.
         /// </summary>
-        public void DPClientInstructionsAsync(string p_ClientCode, System.DateTime p_FromInstructionDate, System.DateTime p_ToInstructionDate, int p_FormSlipNo, int p_ToSlipNo, string p_SettlementNo, int p_InstructionsType, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, object userState) {
+        public void DPClientInstructionsAsync(string p_ClientCode, System.DateTime p_FromInstructionDate, System.DateTime p_ToInstructionDate, int p_FormSlipNo, int p_ToSlipNo, string p_SettlementNo, int p_InstructionsType, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -450,7 +450,7 @@ namespace FenraTo.QueryDataProxy {
         /// flags select which sections are requested. The CDSL date range and all-holding flag go
         /// through unchanged on both paths.
         /// </summary>
-        public void DPClientInformationAsync(string p_ClientCode, bool p_IsHolding, bool p_IsTransaction, bool p_IsLedgerBalance, bool p_IsInstruction, bool p_IsFees, bool p_IsSignature, bool p_IsDemat, bool p_IsRemat, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, bool vCDSLAllHolding, System.DateTime vCDSLFromDate, System.DateTime vCDSLToDate, object userState) {
+        public void DPClientInformationAsync(string p_ClientCode, bool p_IsHolding, bool p_IsTransaction, bool p_IsLedgerBalance, bool p_IsInstruction, bool p_IsFees, bool p_IsSignature, bool p_IsDemat, bool p_IsRemat, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, bool vCDSLAllHolding, System.DateTime vCDSLFromDate, System.DateTime vCDSLToDate, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -492,7 +492,7 @@ namespace FenraTo.QueryDataProxy {
         /// IsNSDL is part of the remote contract. The in-process call to GetNSDLParam shown here
         /// takes no such argument.
         /// </summary>
-        public void GetDPParamAsync(string Clientcode, bool vIsFinanciaYear, bool vIsDpDetails, bool vIsHoldingDates, bool IsNSDL, object userState) {
+        public void GetDPParamAsync(string Clientcode, bool vIsFinanciaYear, bool vIsDpDetails, bool vIsHoldingDates, bool IsNSDL, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -529,7 +529,7 @@ namespace FenraTo.QueryDataProxy {
         /// MISCDataContext is sent as part of the request. Only the returned zip result reaches the
         /// handler.
         /// </summary>
-        public void getMiscDetailsAsync(string tcClientCode, Model.MISCDetails MISCDataContext, object userState) {
+        public void getMiscDetailsAsync(string tcClientCode, Model.MISCDetails MISCDataContext, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;
@@ -561,7 +561,7 @@ namespace FenraTo.QueryDataProxy {
         /// tcBackend is supplied by the caller here, unlike the portfolio query below, which fixes
         /// it. tnDatasessionid and tcDbfalias are passed through untouched.
         /// </summary>
-        public void GetClientlisttableAsync(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend, string tcFirmFilter, object userState) {
+        public void GetClientlisttableAsync(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend, string tcFirmFilter, object userState = null) {
             QuanevoDataServiceClient client;
             Exception _Exception;
             Model.clsZipFile mResult;

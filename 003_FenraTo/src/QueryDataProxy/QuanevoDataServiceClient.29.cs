@@ -8,14 +8,6 @@ namespace FenraTo.QueryDataProxy {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
         
-        public Model.clsZipFile Nbfcctrl(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) {
-            if (this.TwoTier) {
-                return new BLL.bllDashBoard(this.CurrentUserObj).Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
-            }
-            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
-            return QuanevoDataClient.Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
-        }
-        
         public System.Threading.Tasks.Task<Model.clsZipFile> NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) {
             if (this.TwoTier) {
                 return new BLL.bllDashBoard(this.CurrentUserObj).NbfcctrlAsync(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
@@ -23,10 +15,8 @@ namespace FenraTo.QueryDataProxy {
             QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
             return QuanevoDataClient.NbfcctrlAsync(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
         }
-        
-        public event System.EventHandler<NbfcctrlCompletedEventArgs> NbfcctrlCompleted;
 
-        public void NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode, object userState) {
+        public void NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate { 
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -52,14 +42,6 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public Model.clsZipFile IVRLogDetails(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) {
-            if (this.TwoTier) {
-                return new BLL.bllDashBoard(this.CurrentUserObj).IVRLogDetails(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
-            }
-            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
-            return QuanevoDataClient.IVRLogDetails(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
-        }
-        
         public System.Threading.Tasks.Task<Model.clsZipFile> IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) {
             if (this.TwoTier) {
                 return new BLL.bllDashBoard(this.CurrentUserObj).IVRLogDetailsAsync(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
@@ -68,9 +50,7 @@ namespace FenraTo.QueryDataProxy {
             return QuanevoDataClient.IVRLogDetailsAsync(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
         }
         
-        public event System.EventHandler<IVRLogDetailsCompletedEventArgs> IVRLogDetailsCompleted;
-        
-        public void IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode, object userState) {
+        public void IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate { 
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -96,14 +76,6 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public System.Collections.Generic.List<string> GetRolesDetails(string AddRole, string EditRole, string DeleteRole) {
-            if (this.TwoTier) {
-                return new BLL.bllLDClassLibrary(this.CurrentUserObj).GetRolesDetails(AddRole, EditRole, DeleteRole);
-            }
-            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
-            return QuanevoDataClient.GetRolesDetails(AddRole, EditRole, DeleteRole);
-        }
-        
         public System.Threading.Tasks.Task<System.Collections.Generic.List<string>> GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole) {
             if (this.TwoTier) {
                 return new BLL.bllLDClassLibrary(this.CurrentUserObj).GetRolesDetailsAsync(AddRole, EditRole, DeleteRole);
@@ -112,9 +84,7 @@ namespace FenraTo.QueryDataProxy {
             return QuanevoDataClient.GetRolesDetailsAsync(AddRole, EditRole, DeleteRole);
         }
         
-        public event System.EventHandler<GetRolesDetailsCompletedEventArgs> GetRolesDetailsCompleted;
-        
-        public void GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole, object userState) {
+        public void GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate { 
                 System.Exception _Exception = null;
                 System.Collections.Generic.List<string> mResult = new System.Collections.Generic.List<string>();
@@ -140,14 +110,6 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public Model.clsZipFile getProbableBreak(Model.ShortageDeliveryEntity param) {
-            if (this.TwoTier) {
-                return new BLL.bllShortageDelivery(this.CurrentUserObj).getProbableBreak(param);
-            }
-            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
-            return QuanevoDataClient.getProbableBreak(param);
-        }
-        
         public System.Threading.Tasks.Task<Model.clsZipFile> getProbableBreakAsync(Model.ShortageDeliveryEntity param) {
             if (this.TwoTier) {
                 return new BLL.bllShortageDelivery(this.CurrentUserObj).getProbableBreakAsync(param);
@@ -156,9 +118,7 @@ namespace FenraTo.QueryDataProxy {
             return QuanevoDataClient.getProbableBreakAsync(param);
         }
         
-        public event System.EventHandler<getProbableBreakCompletedEventArgs> getProbableBreakCompleted;
-        
-        public void getProbableBreakAsync(Model.ShortageDeliveryEntity param, object userState) {
+        public void getProbableBreakAsync(Model.ShortageDeliveryEntity param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate { 
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -184,14 +144,6 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public Model.clsZipFile getExchProbableBreak(Model.ShortageDeliveryEntity param) {
-            if (this.TwoTier) {
-                return new BLL.bllShortageDelivery(this.CurrentUserObj).getExchProbableBreak(param);
-            }
-            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
-            return QuanevoDataClient.getExchProbableBreak(param);
-        }
-        
         public System.Threading.Tasks.Task<Model.clsZipFile> getExchProbableBreakAsync(Model.ShortageDeliveryEntity param) {
             if (this.TwoTier) {
                 return new BLL.bllShortageDelivery(this.CurrentUserObj).getExchProbableBreakAsync(param);
@@ -200,9 +152,7 @@ namespace FenraTo.QueryDataProxy {
             return QuanevoDataClient.getExchProbableBreakAsync(param);
         }
         
-        public event System.EventHandler<getExchProbableBreakCompletedEventArgs> getExchProbableBreakCompleted;
-        
-        public void getExchProbableBreakAsync(Model.ShortageDeliveryEntity param, object userState) {
+        public void getExchProbableBreakAsync(Model.ShortageDeliveryEntity param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate { 
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;

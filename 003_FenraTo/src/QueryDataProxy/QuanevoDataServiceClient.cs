@@ -12,7 +12,6 @@ namespace FenraTo.QueryDataProxy
 {
 public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService
 {
-    List<string> RoleButton;
 
     #region DepositoryReport
     /// <summary>

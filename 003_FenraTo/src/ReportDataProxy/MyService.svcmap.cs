@@ -6,7 +6,7 @@ namespace FenraTo.ReportDataProxy {
     [System.Diagnostics.DebuggerStepThrough()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
         
-        public void getDosBankrecoSummaryAsync(System.DateTime tdRecouptodate, int tnRecomade, int tnFileType, int tncopies, string tcFirmname, string tcfilename, int tnDaytodaypledge, string tcCommodityfirmnumber, string PreFinancialYear, int tnMg13varfile, object userState) {
+        public void getDosBankrecoSummaryAsync(System.DateTime tdRecouptodate, int tnRecomade, int tnFileType, int tncopies, string tcFirmname, string tcfilename, int tnDaytodaypledge, string tcCommodityfirmnumber, string PreFinancialYear, int tnMg13varfile, object userState = null) {
             void getDosBankrecoSummaryAsync1() {
                 MyServiceClient _SubResult; string _OutputType = string.Empty;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -36,7 +36,7 @@ namespace FenraTo.ReportDataProxy {
             getDosBankrecoSummaryAsync1();
         }
 
-        public void getDosCashbankcheckermakerAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnFileType, int tncopies, string tcfilename, string tcVoucherTyp, string PreFinancialYear, object userState) {
+        public void getDosCashbankcheckermakerAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnFileType, int tncopies, string tcfilename, string tcVoucherTyp, string PreFinancialYear, object userState = null) {
             void getDosCashbankcheckermakerAsync1() {
                 MyServiceClient _SubResult; string _OutputType = string.Empty;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -66,7 +66,7 @@ namespace FenraTo.ReportDataProxy {
             getDosCashbankcheckermakerAsync1();
         }
 
-        public void getCashBankLOGReportAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState) {
+        public void getCashBankLOGReportAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState = null) {
             void getCashBankLOGReportAsync1() {
                 MyServiceClient _SubResult; string _OutputType = string.Empty;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -96,7 +96,7 @@ namespace FenraTo.ReportDataProxy {
             getCashBankLOGReportAsync1();
         }
 
-        public void getDosCBankStatementAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOpeningbalance, string tcBankName, string OptionTyp, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState) {
+        public void getDosCBankStatementAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOpeningbalance, string tcBankName, string OptionTyp, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState = null) {
             void getDosCBankStatementAsync1() {
                 MyServiceClient _SubResult; string _OutputType = string.Empty;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -126,7 +126,7 @@ namespace FenraTo.ReportDataProxy {
             getDosCBankStatementAsync1();
         }
 
-        public void getDosReportJournalvoucherAsync(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState) {
+        public void getDosReportJournalvoucherAsync(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, object userState = null) {
             void getDosReportJournalvoucherAsync1() {
                 MyServiceClient _SubResult; string _OutputType = string.Empty;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -156,7 +156,7 @@ namespace FenraTo.ReportDataProxy {
             getDosReportJournalvoucherAsync1();
         }
 
-        public void GetDosISINMasterAsync(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, object userState) {
+        public void GetDosISINMasterAsync(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, object userState = null) {
             void GetDosISINMasterAsync1() {
                 MyServiceClient _SubResult; string _OutputType = string.Empty;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -186,7 +186,7 @@ namespace FenraTo.ReportDataProxy {
             GetDosISINMasterAsync1();
         }
 
-        public void getDerivativeDosFileAsync(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, string lcMainString, int tnFileType, object userState) {
+        public void getDerivativeDosFileAsync(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, string lcMainString, int tnFileType, object userState = null) {
             void getDerivativeDosFileAsync1() {
                 MyServiceClient _SubResult;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -216,7 +216,7 @@ namespace FenraTo.ReportDataProxy {
             getDerivativeDosFileAsync1();
         }
 
-        public void GetDerivativeMarketLoadAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcBrowExcel, object userState) {
+        public void GetDerivativeMarketLoadAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcBrowExcel, object userState = null) {
             void GetDerivativeMarketLoadAsync1() {
                 MyServiceClient _SubResult;Exception _Exception = null;Model.clsZipFile _Result = null;int _count = 0;System.Collections.Generic.List<string> _RoleButton = null;
                 try
@@ -245,7 +245,7 @@ namespace FenraTo.ReportDataProxy {
             GetDerivativeMarketLoadAsync1();
         }
 
-        public void GetSpanMarginReportNameAsync(string ClientCode, Model.ClientSpanMarginCriteria objClientSpanMarginCriteria, bool tlBrowseData, object userState) {
+        public void GetSpanMarginReportNameAsync(string ClientCode, Model.ClientSpanMarginCriteria objClientSpanMarginCriteria, bool tlBrowseData, object userState = null) {
             void GetSpanMarginReportNameAsync1() {
                 MyServiceClient _SubResult;Exception _Exception = null;string _Result = null;
                 try
@@ -275,7 +275,7 @@ namespace FenraTo.ReportDataProxy {
             GetSpanMarginReportNameAsync1();
         }
 
-        public void ExportSpanMarginRptAsync(Model.ClientSpanMarginCriteria objClientSpanMarginCriteria, bool tlBrowseData, object userState) {
+        public void ExportSpanMarginRptAsync(Model.ClientSpanMarginCriteria objClientSpanMarginCriteria, bool tlBrowseData, object userState = null) {
             void ExportSpanMarginRptAsync1() {
                 MyServiceClient _SubResult;Exception _Exception = null;string _Result = null;
                 try
@@ -305,7 +305,7 @@ namespace FenraTo.ReportDataProxy {
             ExportSpanMarginRptAsync1();
         }
 
-        public void getDosSaudaregisterAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string tcExchBooktyp, string tcTrnsactionType, int tnFileType, int tncopies, string tcfilename, string OptionType, int tnZeroBrokerage, int tnOnlyError, object userState) {
+        public void getDosSaudaregisterAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string tcExchBooktyp, string tcTrnsactionType, int tnFileType, int tncopies, string tcfilename, string OptionType, int tnZeroBrokerage, int tnOnlyError, object userState = null) {
             void getDosSaudaregisterAsync1() {
                 MyServiceClient _SubResult; string _OutputType = string.Empty;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -335,7 +335,7 @@ namespace FenraTo.ReportDataProxy {
             getDosSaudaregisterAsync1();
         }
 
-        public void getDosReportSettelmentMasterAsync(string tcExchange, string tcBooktype, int tnFileType, int tncopies, string tcfilename, object userState) {
+        public void getDosReportSettelmentMasterAsync(string tcExchange, string tcBooktype, int tnFileType, int tncopies, string tcfilename, object userState = null) {
             void getDosReportSettelmentMasterAsync1() {
                 MyServiceClient _SubResult; string _OutputType = string.Empty;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -365,7 +365,7 @@ namespace FenraTo.ReportDataProxy {
             getDosReportSettelmentMasterAsync1();
         }
 
-        public void getDuplicateIDAsync(int tnAngleselection, int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, string p_OutputType, object userState) {
+        public void getDuplicateIDAsync(int tnAngleselection, int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, string p_OutputType, object userState = null) {
             void getDuplicateIDAsync1() {
                 MyServiceClient _SubResult;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -395,7 +395,7 @@ namespace FenraTo.ReportDataProxy {
             getDuplicateIDAsync1();
         }
 
-        public void getStockLimitViolationAsync(string tcfirmnumber, System.DateTime tdPOAdate, int tnIgnorefirm, string tcNBFCfirmnumber, int tnAscendingorder, string tcOrderwise, object userState) {
+        public void getStockLimitViolationAsync(string tcfirmnumber, System.DateTime tdPOAdate, int tnIgnorefirm, string tcNBFCfirmnumber, int tnAscendingorder, string tcOrderwise, object userState = null) {
             void getStockLimitViolationAsync1() {
                 MyServiceClient _SubResult;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try
@@ -425,7 +425,7 @@ namespace FenraTo.ReportDataProxy {
             getStockLimitViolationAsync1();
         }
 
-        public void DownloadPDFAsync(string DocUrl, long Offset, int BufferSize, object userState) {
+        public void DownloadPDFAsync(string DocUrl, long Offset, int BufferSize, object userState = null) {
             void DownloadPDFAsync1() {
                 MyServiceClient _SubResult;Exception _Exception = null;byte[] _Result = null;
                 try
@@ -455,7 +455,7 @@ namespace FenraTo.ReportDataProxy {
             DownloadPDFAsync1();
         }
 
-        public void getBulkdealdetailsAsync(string lcCashSettleFilter, double lnBulkPerc, string lcMainString, string lcSubstring, object userState) {
+        public void getBulkdealdetailsAsync(string lcCashSettleFilter, double lnBulkPerc, string lcMainString, string lcSubstring, object userState = null) {
             void getBulkdealdetailsAsync1() {
                 MyServiceClient _SubResult;Exception _Exception = null;Model.clsZipFile _Result = null;
                 try

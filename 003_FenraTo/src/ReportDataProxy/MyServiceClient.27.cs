@@ -12,7 +12,7 @@ namespace FenraTo.ReportDataProxy {
         /// completion event is deferred to the UI dispatcher, so calling this from the UI thread
         /// blocks the UI until the report call returns.
         /// </summary>
-        public void BillSummary1Async(string tcBackend, int tnDatasessionid, string tcDbfalias, int tnIncludejv, int tnAngleselection, string tcBillsumfilter, string tcLedgersumfilter, System.DateTime tdLedgerdate, int tnClearbalance, System.DateTime tdTransactiondate, object userState) {
+        public void BillSummary1Async(string tcBackend, int tnDatasessionid, string tcDbfalias, int tnIncludejv, int tnAngleselection, string tcBillsumfilter, string tcLedgersumfilter, System.DateTime tdLedgerdate, int tnClearbalance, System.DateTime tdTransactiondate, object userState = null) {
                     // This stays null on success. On failure it holds the exception, which travels
                     // to the handler through the event args instead of being thrown to the caller.
                     Exception mException = null;
@@ -70,7 +70,7 @@ namespace FenraTo.ReportDataProxy {
         /// This raises BillSummaryCompleted, while BillSummary1Async raises BillSummary1Completed
         /// for the same underlying call.
         /// </summary>
-        public void BillSummaryAsync(string tcBackend, int tnDatasessionid, string tcDbfalias, int tnIncludejv, int tnAngleselection, string tcBillsumfilter, string tcLedgersumfilter, System.DateTime tdLedgerdate, int tnClearbalance, System.DateTime tdTransactiondate, object userState) {
+        public void BillSummaryAsync(string tcBackend, int tnDatasessionid, string tcDbfalias, int tnIncludejv, int tnAngleselection, string tcBillsumfilter, string tcLedgersumfilter, System.DateTime tdLedgerdate, int tnClearbalance, System.DateTime tdTransactiondate, object userState = null) {
                     Exception mException = null;
                     Model.clsZipFile mResult = null;
 
@@ -108,7 +108,7 @@ namespace FenraTo.ReportDataProxy {
         /// The template is sent only through the remote client. When TwoTier is set, no call is
         /// made and the completion event still fires with a null Error.
         /// </summary>
-        public void SaveReportTemplateAsync(Model.Login.ReportSetting objReport, string Name, object userState) {
+        public void SaveReportTemplateAsync(Model.Login.ReportSetting objReport, string Name, object userState = null) {
                     Exception mException = null;
 
                     try
@@ -139,7 +139,7 @@ namespace FenraTo.ReportDataProxy {
         /// This follows the same pattern as the other requests: a synchronous call, any exception
         /// captured, and completion posted to the UI thread.
         /// </summary>
-        public void GetConfirmReportNameAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
+        public void GetConfirmReportNameAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState = null) {
                     Exception mException = null;
                     string mResult = null;
 
@@ -170,7 +170,7 @@ namespace FenraTo.ReportDataProxy {
                     }));
         }
         
-        public void GetNotionalReportNameAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
+        public void GetNotionalReportNameAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState = null) {
                     Exception mException = null;
                     string mResult = null;
 
@@ -205,7 +205,7 @@ namespace FenraTo.ReportDataProxy {
         /// The email-send request returns a zip file object rather than a name, so handlers get a
         /// clsZipFile or null.
         /// </summary>
-        public void GetNotionalEmailSendAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
+        public void GetNotionalEmailSendAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState = null) {
                     Exception mException = null;
                     Model.clsZipFile mResult = null;
 
@@ -240,7 +240,7 @@ namespace FenraTo.ReportDataProxy {
         /// Like GetNotionalEmailSendAsync, this takes the notional profit-and-loss criteria but
         /// calls the transaction-client email operation.
         /// </summary>
-        public void GetTxnClientEmailSendAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
+        public void GetTxnClientEmailSendAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState = null) {
                     Exception mException = null;
                     Model.clsZipFile mResult = null;
 
@@ -274,7 +274,7 @@ namespace FenraTo.ReportDataProxy {
         /// <summary>
         /// The export returns a string result, which is null when the call fails.
         /// </summary>
-        public void ExportNotionalProfitLossRptAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
+        public void ExportNotionalProfitLossRptAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState = null) {
                     Exception mException = null;
                     string mResult = null;
 
@@ -305,7 +305,7 @@ namespace FenraTo.ReportDataProxy {
                     }));
         }
         
-        public void GetTxnReportNameAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
+        public void GetTxnReportNameAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState = null) {
                     Exception mException = null;
                     string mResult = null;
 
@@ -340,7 +340,7 @@ namespace FenraTo.ReportDataProxy {
         /// The lowercase t in ExporttransactionRpt matches the service operation name and must stay
         /// as is for the call to bind.
         /// </summary>
-        public void ExporttransactionRptAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
+        public void ExporttransactionRptAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState = null) {
                     Exception mException = null;
                     string mResult = null;
 
@@ -371,7 +371,7 @@ namespace FenraTo.ReportDataProxy {
                     }));
         }
 
-        public void GetBrokTallyReportNameAsync(Model.BrokTallyCriteria objBrokTallyCriteria, object userState) {
+        public void GetBrokTallyReportNameAsync(Model.BrokTallyCriteria objBrokTallyCriteria, object userState = null) {
                     Exception mException = null;
                     string mResult = null;
 
@@ -406,7 +406,7 @@ namespace FenraTo.ReportDataProxy {
         /// The file location is passed through unchanged to either path; it is interpreted where
         /// the report is produced.
         /// </summary>
-        public void getFinStatmntDatFilesAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, string tcFileLocation, object userState) {
+        public void getFinStatmntDatFilesAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, string tcFileLocation, object userState = null) {
                     Exception mException = null;
                     Model.clsZipFile mResult = null;
 
@@ -440,7 +440,7 @@ namespace FenraTo.ReportDataProxy {
         /// <summary>
         /// ClientDet is a second output and is delivered to the handler alongside the name list.
         /// </summary>
-        public void GetFinancialReportNameAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, bool IsLedgerTableUsed, object userState) {
+        public void GetFinancialReportNameAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, bool IsLedgerTableUsed, object userState = null) {
                     Exception mException = null;
                     System.Collections.Generic.List<string> mResult = null;
                     // ClientDet is declared outside the try block so the dispatcher lambda can
@@ -486,7 +486,7 @@ namespace FenraTo.ReportDataProxy {
         /// This variant takes no ledger flag and no second output; its only result is the list of
         /// names.
         /// </summary>
-        public void GetFinancialReportNameOrgAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, object userState) {
+        public void GetFinancialReportNameOrgAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, object userState = null) {
                     Exception mException = null;
                     System.Collections.Generic.List<string> mResult = null;
 
@@ -519,7 +519,7 @@ namespace FenraTo.ReportDataProxy {
                     }));
         }
         
-        public void ExportFinancialReportAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, object userState) {
+        public void ExportFinancialReportAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, object userState = null) {
                     Exception mException = null;
                     string mResult = null;
 
@@ -554,7 +554,7 @@ namespace FenraTo.ReportDataProxy {
         /// The ledger PDF is requested only through the remote client. When TwoTier is set, no call
         /// is made and completion reports no error.
         /// </summary>
-        public void getLedgerPdfAsync(System.Collections.Generic.List<string> _FileList, System.Collections.Generic.List<string> _Param, byte[] bytesFin, byte[] bytesFinCri, object userState) {
+        public void getLedgerPdfAsync(System.Collections.Generic.List<string> _FileList, System.Collections.Generic.List<string> _Param, byte[] bytesFin, byte[] bytesFinCri, object userState = null) {
                     Exception mException = null;
 
                     try
@@ -584,7 +584,7 @@ namespace FenraTo.ReportDataProxy {
         /// <summary>
         /// The result is raw PDF bytes, or null when the call fails.
         /// </summary>
-        public void getBritevanFinancialstatementPDFAsync(string tcClientcode, System.DateTime tdStartdate, System.DateTime tdEnddate, string p_UserName, string p_Password, string p_DataString, string p_FirmNumber, string p_FinancialYear, object userState) {
+        public void getBritevanFinancialstatementPDFAsync(string tcClientcode, System.DateTime tdStartdate, System.DateTime tdEnddate, string p_UserName, string p_Password, string p_DataString, string p_FirmNumber, string p_FinancialYear, object userState = null) {
                     Exception mException = null;
                     byte[] mResult = null;
 
@@ -622,7 +622,7 @@ namespace FenraTo.ReportDataProxy {
         /// This takes the same parameters as the financial statement request and also returns PDF
         /// bytes.
         /// </summary>
-        public void getBritevanGlobalCashfostatementPDFAsync(string tcClientcode, System.DateTime tdStartdate, System.DateTime tdEnddate, string p_UserName, string p_Password, string p_DataString, string p_FirmNumber, string p_FinancialYear, object userState) {
+        public void getBritevanGlobalCashfostatementPDFAsync(string tcClientcode, System.DateTime tdStartdate, System.DateTime tdEnddate, string p_UserName, string p_Password, string p_DataString, string p_FirmNumber, string p_FinancialYear, object userState = null) {
                     Exception mException = null;
                     byte[] mResult = null;
 
@@ -657,7 +657,7 @@ namespace FenraTo.ReportDataProxy {
         /// tnCommodityMergedContract is passed unchanged to both paths; its meaning is decided by
         /// the service.
         /// </summary>
-        public void getBritevanContractFilePDFAsync(string tcClientcode, System.DateTime tdStartdate, System.DateTime tdEnddate, string p_UserName, string p_Password, string p_DataString, string p_FirmNumber, string p_FinancialYear, int tnCommodityMergedContract, object userState) {
+        public void getBritevanContractFilePDFAsync(string tcClientcode, System.DateTime tdStartdate, System.DateTime tdEnddate, string p_UserName, string p_Password, string p_DataString, string p_FirmNumber, string p_FinancialYear, int tnCommodityMergedContract, object userState = null) {
                     Exception mException = null;
                     byte[] mResult = null;
 
@@ -691,7 +691,7 @@ namespace FenraTo.ReportDataProxy {
         /// <summary>
         /// The shortage report result is a string, which is null when the call fails.
         /// </summary>
-        public void GetProbableShortageReportAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity, object userState) {
+        public void GetProbableShortageReportAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity, object userState = null) {
                     Exception mException = null;
                     string mResult = null;
 

@@ -6,12 +6,6 @@ namespace FenraTo.ReportDataProxy {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
-        public void derpossummaryAsync(int tnDatasessionid, string tcExchangecode, string tcBooktypecode, int tnVallan, System.DateTime tdTransactiondate, string tcDbfalias, int tnAngleselection, string tcBackend, int tnOnlyfofa, System.DateTime tdFinancedate, int tnExcludebillspan, bool tlFamily, int tnOnlyviolation, double tnViolationamount, string tcOrderdataby, int tnIgnoresubbroker, int tnClienttrades, int tnFoStocks, int tnMarginstock, string tcSettlementfilter, int tnIlliquidpickup, System.DateTime tdIlliquiddate, int tnCorporateCollateralfactor, int tnPickupltp, System.DateTime tdMarketdate, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.Onderpossummaryheaders),
-                    new DerpossummaryState() {
-                        MyServiceClient = this,
-                        tnDatasessionid = tnDatasessionid, tcExchangecode = tcExchangecode, tcBooktypecode = tcBooktypecode, tnVallan = tnVallan, tdTransactiondate = tdTransactiondate, tcDbfalias = tcDbfalias, tnAngleselection = tnAngleselection, tcBackend = tcBackend, tnOnlyfofa = tnOnlyfofa, tdFinancedate = tdFinancedate, tnExcludebillspan = tnExcludebillspan, tlFamily = tlFamily, tnOnlyviolation = tnOnlyviolation, tnViolationamount = tnViolationamount, tcOrderdataby = tcOrderdataby, tnIgnoresubbroker = tnIgnoresubbroker, tnClienttrades = tnClienttrades, tnFoStocks = tnFoStocks, tnMarginstock = tnMarginstock, tcSettlementfilter = tcSettlementfilter, tnIlliquidpickup = tnIlliquidpickup, tdIlliquiddate = tdIlliquiddate, tnCorporateCollateralfactor = tnCorporateCollateralfactor, tnPickupltp = tnPickupltp, tdMarketdate = tdMarketdate, userState = userState});
-        }
 
         private void Onderpossummaryheaders(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((DerpossummaryState) (CsvEnc)).MyServiceClient);
@@ -40,19 +34,6 @@ namespace FenraTo.ReportDataProxy {
             }));
         }
 
-        public void getDpDetailsAsync(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OngetDpDetailsheaders),
-                    new GetDpDetailsState() {
-                        MyServiceClient = this,
-                        tcMainString = tcMainString,
-                        tcOutputFileName = tcOutputFileName,
-                        tnNoOfCopies = tnNoOfCopies,
-                        tcCompnayName = tcCompnayName,
-                        tcAction = tcAction,
-                        userState = userState
-                    });
-        }
-
         private void OngetDpDetailsheaders(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((GetDpDetailsState) (CsvEnc)).MyServiceClient);
             GetDpDetailsState state = (GetDpDetailsState) (CsvEnc);
@@ -77,13 +58,6 @@ namespace FenraTo.ReportDataProxy {
                             result}, exception, false, state.userState));
                 }
             }));
-        }
-
-        public void SpaninterestcalculationAsync(string tcfirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnCreditInterest, int tnExcludefo, int tnSetoff, string tcExchangecode, int tnIncludemargin, double tnChargeabove, int tnAngleSelection, Model.SpanInterest Options, string tcClientCode, string tcCgstoffsetaccount, string tcSgstoffsetaccount, string tcIgstoffsetaccount, string tcUgstoffsetaccount, int tnApplygst, string tcServicestate, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnSpaninterestcalculationheaders),
-                    new SpaninterestcalculationState() {
-                        MyServiceClient = this,
-                        tcfirmnumber = tcfirmnumber, tdStartdate = tdStartdate, tdEnddate = tdEnddate, tnCreditInterest = tnCreditInterest, tnExcludefo = tnExcludefo, tnSetoff = tnSetoff, tcExchangecode = tcExchangecode, tnIncludemargin = tnIncludemargin, tnChargeabove = tnChargeabove, tnAngleSelection = tnAngleSelection, Options = Options, tcClientCode = tcClientCode, tcCgstoffsetaccount = tcCgstoffsetaccount, tcSgstoffsetaccount = tcSgstoffsetaccount, tcIgstoffsetaccount = tcIgstoffsetaccount, tcUgstoffsetaccount = tcUgstoffsetaccount, tnApplygst = tnApplygst, tcServicestate = tcServicestate, userState = userState});
         }
 
         private void OnSpaninterestcalculationheaders(object CsvEnc) {
@@ -113,15 +87,6 @@ namespace FenraTo.ReportDataProxy {
             }));
         }
 
-        public void SpaninterestcalculationCSVAsync(string CsvFileName, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnSpaninterestcalculationCSVCompletedCSVCsvyEncd),
-                    new SpaninterestcalculationCSVState() {
-                        MyServiceClient = this,
-                        CsvFileName = CsvFileName,
-                        userState = userState,
-                    });
-        }
-
         private void OnSpaninterestcalculationCSVCompletedCSVCsvyEncd(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((SpaninterestcalculationCSVState) (CsvEnc)).MyServiceClient);
             SpaninterestcalculationCSVState state = (SpaninterestcalculationCSVState) (CsvEnc);
@@ -146,15 +111,6 @@ namespace FenraTo.ReportDataProxy {
                             result}, exception, false, state.userState));
                 }
             }));
-        }
-
-        public void GetUltimateReportNameAsync(Model.UltimateStatusDeliveryCriteria objUltimateStatus, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnGetUltimateReportNameheaders),
-                    new GetUltimateReportNameState() {
-                        MyServiceClient = this,
-                        objUltimateStatus = objUltimateStatus,
-                        userState = userState,
-                    });
         }
 
         private void OnGetUltimateReportNameheaders(object CsvEnc) {
@@ -183,15 +139,6 @@ namespace FenraTo.ReportDataProxy {
             }));
         }
 
-        public void ExportUltimateRptAsync(Model.UltimateStatusDeliveryCriteria objUltimate, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnExportUltimateRptheaders),
-                    new ExportUltimateRptState() {
-                        MyServiceClient = this,
-                        objUltimate = objUltimate,
-                        userState = userState,
-                    });
-        }
-
         private void OnExportUltimateRptheaders(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((ExportUltimateRptState) (CsvEnc)).MyServiceClient);
             ExportUltimateRptState state = (ExportUltimateRptState) (CsvEnc);
@@ -216,15 +163,6 @@ namespace FenraTo.ReportDataProxy {
                                     result}, exception, false, state.userState));
                 }
             }));
-        }
-
-        public void GetGlobalDelSharesReportNameAsync(Model.UltimateStatusDeliveryCriteria objUltimateStatus, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem( new System.Threading.WaitCallback(this.OnGetGlobalDelSharesReportNameheaders),
-                    new GetGlobalDelSharesReportNameState() {
-                        MyServiceClient = this,
-                        objUltimateStatus = objUltimateStatus,
-                        userState = userState,
-                    });
         }
 
         private void OnGetGlobalDelSharesReportNameheaders(object CsvEnc) {
@@ -253,15 +191,6 @@ namespace FenraTo.ReportDataProxy {
             }));
         }
 
-        public void GetGlobalDelSharesRptAsync(Model.UltimateStatusDeliveryCriteria objGlobal, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnGetGlobalDelSharesRptheaders),
-                    new GetGlobalDelSharesRptState() {
-                        MyServiceClient = this,
-                        objGlobal = objGlobal,
-                        userState = userState,
-                    });
-        }
-
         private void OnGetGlobalDelSharesRptheaders(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((GetGlobalDelSharesRptState) (CsvEnc)).MyServiceClient);
             GetGlobalDelSharesRptState state = (GetGlobalDelSharesRptState) (CsvEnc);
@@ -288,14 +217,6 @@ namespace FenraTo.ReportDataProxy {
             }));
         }
 
-        public void GetNormalDepositoryAsync(long tnLastserialno, string tcSlipbookxmlfile, string tcDpid, string tcDepository, int tnOptionselected, string tcExchangecode, System.DateTime tdExecutiondate, int tnEntireserialno, long tnStartserial, long tnEndserial, string tcParentbroker, string tcOperation, int tnReinitialize, int tnClubisin, string tcOrderby, string OptionType, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnGetNormalDepositoryheaders),
-                    new GetNormalDepositoryState() {
-                        MyServiceClient = this,
-                        tnLastserialno = tnLastserialno, tcSlipbookxmlfile = tcSlipbookxmlfile, tcDpid = tcDpid, tcDepository = tcDepository, tnOptionselected = tnOptionselected, tcExchangecode = tcExchangecode, tdExecutiondate = tdExecutiondate, tnEntireserialno = tnEntireserialno, tnStartserial = tnStartserial, tnEndserial = tnEndserial, tcParentbroker = tcParentbroker, tcOperation = tcOperation, tnReinitialize = tnReinitialize, tnClubisin = tnClubisin, tcOrderby = tcOrderby, OptionType = OptionType, userState = userState
-                    });
-        }
-
         private void OnGetNormalDepositoryheaders(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((GetNormalDepositoryState) (CsvEnc)).MyServiceClient);
             GetNormalDepositoryState state = (GetNormalDepositoryState) (CsvEnc);
@@ -320,14 +241,6 @@ namespace FenraTo.ReportDataProxy {
                                     result}, exception, false, state.userState));
                 }
             }));
-        }
-        
-        public void GetNormalDepositoryDosFileAsync(string listFileName, string DPName, string DpCode, System.DateTime ExecutionDate, string TextFileName, int NoCopies, string SelectedInput, string Address, string OptionName, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnGetNormalDepositoryDosFileheaders),
-                    new GetNormalDepositoryDosFileState() {
-                        MyServiceClient = this,
-                        listFileName = listFileName, DPName = DPName, DpCode = DpCode, ExecutionDate = ExecutionDate, TextFileName = TextFileName, NoCopies = NoCopies, SelectedInput = SelectedInput, Address = Address, OptionName = OptionName, userState = userState
-                    });
         }
 
         private void OnGetNormalDepositoryDosFileheaders(object CsvEnc) {
@@ -356,14 +269,6 @@ namespace FenraTo.ReportDataProxy {
             }));
         }
 
-        public void GetPoolToPrincipalAsync(long tnLastserialno, string tcSlipbookxmlfile, string tcDpid, string tcDepository, int tnOptionselected, string tcExchangecode, System.DateTime tdExecutiondate, int tnEntireserialno, int tnStartserial, int tnEndserial, string tcParentbroker, string tcOperation, int tnReinitialize, int tnClubisin, string tcOrderby, string OptionType, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnGetPoolToPrincipalheaders),
-                    new GetPoolToPrincipalState() {
-                        MyServiceClient = this,
-                        tnLastserialno = tnLastserialno, tcSlipbookxmlfile = tcSlipbookxmlfile, tcDpid = tcDpid, tcDepository = tcDepository, tnOptionselected = tnOptionselected, tcExchangecode = tcExchangecode, tdExecutiondate = tdExecutiondate, tnEntireserialno = tnEntireserialno, tnStartserial = tnStartserial, tnEndserial = tnEndserial, tcParentbroker = tcParentbroker, tcOperation = tcOperation, tnReinitialize = tnReinitialize, tnClubisin = tnClubisin, tcOrderby = tcOrderby, OptionType = OptionType, userState = userState
-                    });
-        }
-
         private void OnGetPoolToPrincipalheaders(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((GetPoolToPrincipalState) (CsvEnc)).MyServiceClient);
             GetPoolToPrincipalState state = (GetPoolToPrincipalState) (CsvEnc);
@@ -388,14 +293,6 @@ namespace FenraTo.ReportDataProxy {
                                     result}, exception, false, state.userState));
                 }
             }));
-        }
-
-        public void GetPoolToPrincipalDosFileAsync(string listFileName, string DPName, string DpCode, System.DateTime ExecutionDate, string TextFileName, int NoCopies, string SelectedInput, string Address, string tcExchange, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnGetPoolToPrincipalDosFileheaders),
-                    new GetPoolToPrincipalDosFileState() {
-                        MyServiceClient = this,
-                        listFileName = listFileName, DPName = DPName, DpCode = DpCode, ExecutionDate = ExecutionDate, TextFileName = TextFileName, NoCopies = NoCopies, SelectedInput = SelectedInput, Address = Address, tcExchange = tcExchange, userState = userState
-                    });
         }
 
         private void OnGetPoolToPrincipalDosFileheaders(object CsvEnc) {
@@ -424,14 +321,6 @@ namespace FenraTo.ReportDataProxy {
             }));
         }
 
-        public void GetActualTransferAsync(long tnLastserialno, string tcSlipbookxmlfile, string tcDpid, string tcDepository, int tnOptionselected, string tcExchangecode, System.DateTime tdExecutiondate, int tnEntireserialno, long tnStartserial, long tnEndserial, string tcParentbroker, string tcOperation, int tnReinitialize, int tnClubisin, string tcOrderby, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnGetActualTransferheaders),
-                    new GetActualTransferState() {
-                        MyServiceClient = this,
-                        tnLastserialno = tnLastserialno, tcSlipbookxmlfile = tcSlipbookxmlfile, tcDpid = tcDpid, tcDepository = tcDepository, tnOptionselected = tnOptionselected, tcExchangecode = tcExchangecode, tdExecutiondate = tdExecutiondate, tnEntireserialno = tnEntireserialno, tnStartserial = tnStartserial, tnEndserial = tnEndserial, tcParentbroker = tcParentbroker, tcOperation = tcOperation, tnReinitialize = tnReinitialize, tnClubisin = tnClubisin, tcOrderby = tcOrderby, userState = userState
-                    });
-        }
-
         private void OnGetActualTransferheaders(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((GetActualTransferState) (CsvEnc)).MyServiceClient);
             GetActualTransferState state = (GetActualTransferState) (CsvEnc);
@@ -456,14 +345,6 @@ namespace FenraTo.ReportDataProxy {
                                     result}, exception, false, state.userState));
                 }
             }));
-        }
-        
-        public void GetActualTransferDosFileAsync(string listFileName, string DPName, string DpCode, System.DateTime ExecutionDate, string TextFileName, int NoCopies, string SelectedInput, string Address, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnGetActualTransferDosFileheaders),
-                    new GetActualTransferDosFileState() {
-                        MyServiceClient = this,
-                        listFileName = listFileName, DPName = DPName, DpCode = DpCode, ExecutionDate = ExecutionDate, TextFileName = TextFileName, NoCopies = NoCopies, SelectedInput = SelectedInput, Address = Address, userState = userState
-                    });
         }
 
         private void OnGetActualTransferDosFileheaders(object CsvEnc) {
@@ -492,14 +373,6 @@ namespace FenraTo.ReportDataProxy {
             }));
         }
 
-        public void GetPoaToNbfcInstructionAsync(string tcDpid, string tcDepository, System.DateTime tdExecutiondate, int tnEntireserialno, long tnStartserial, long tnEndserial, string tcTransfertype, string tcInstructiontype, string tcExchangecode, bool tlInterdepository, string tcOperation, string OptionType, int tnReinitialize, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnGetPoaToNbfcInstructionheaders),
-                    new GetPoaToNbfcInstructionState() {
-                        MyServiceClient = this,
-                        tcDpid = tcDpid, tcDepository = tcDepository, tdExecutiondate = tdExecutiondate, tnEntireserialno = tnEntireserialno, tnStartserial = tnStartserial, tnEndserial = tnEndserial, tcTransfertype = tcTransfertype, tcInstructiontype = tcInstructiontype, tcExchangecode = tcExchangecode, tlInterdepository = tlInterdepository, tcOperation = tcOperation, OptionType = OptionType, tnReinitialize = tnReinitialize, userState = userState
-                    });
-        }
-
         private void OnGetPoaToNbfcInstructionheaders(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((GetPoaToNbfcInstructionState) (CsvEnc)).MyServiceClient);
             GetPoaToNbfcInstructionState state = (GetPoaToNbfcInstructionState) (CsvEnc);
@@ -526,14 +399,6 @@ namespace FenraTo.ReportDataProxy {
                                     tcXMLFileName}, exception, false, state.userState));
                 }
             }));
-        }
-
-        public void BentoclientInstructionaddAsync(string tcSlipbookxmlfile, string tcInstructionxmlfile, string tcDpid, string tcDepository, string tcExchangecode, System.DateTime tdExecutiondate, bool tlInterdepository, string tcParentbroker, string tcOperation, int tnReinitialize, int tnClubisin, string tcOrderby, int tnEntireserial, long tnStartserialnumber, long tnEndserialnumber, int tnFileType, string OptionType, string tcClientName, int tnExtraLine, int tnDpname, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OnBentoclientInstructionaddheaders),
-                    new BentoclientInstructionaddState() {
-                        MyServiceClient = this,
-                        tcSlipbookxmlfile = tcSlipbookxmlfile, tcInstructionxmlfile = tcInstructionxmlfile, tcDpid = tcDpid, tcDepository = tcDepository, tcExchangecode = tcExchangecode, tdExecutiondate = tdExecutiondate, tlInterdepository = tlInterdepository, tcParentbroker = tcParentbroker, tcOperation = tcOperation, tnReinitialize = tnReinitialize, tnClubisin = tnClubisin, tcOrderby = tcOrderby, tnEntireserial = tnEntireserial, tnStartserialnumber = tnStartserialnumber, tnEndserialnumber = tnEndserialnumber, tnFileType = tnFileType, OptionType = OptionType, tcClientName = tcClientName, tnExtraLine = tnExtraLine, tnDpname = tnDpname, userState = userState
-                    });
         }
 
         private void OnBentoclientInstructionaddheaders(object CsvEnc) {

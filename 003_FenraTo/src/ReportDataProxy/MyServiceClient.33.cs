@@ -9,15 +9,13 @@ namespace FenraTo.ReportDataProxy {
     
     
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
-
-        public event System.EventHandler<GetDosBrokerageSharingCompletedEventArgs> GetDosBrokerageSharingCompleted;
         /// <summary>
         /// Runs the brokerage sharing report off the UI thread and raises
         /// GetDosBrokerageSharingCompleted on the dispatcher thread. The call returns at once. The
         /// event is the only way to get the result or learn of a failure. userState is passed back
         /// unchanged so a caller can match overlapping requests.
         /// </summary>
-        public void GetDosBrokerageSharingAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState) {
+        public void GetDosBrokerageSharingAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState = null) {
             // The stateInfo argument is not used. Everything the work item needs is captured from
             // the method parameters and from this instance.
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
@@ -66,13 +64,11 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<GetDosDealerMasterCompletedEventArgs> GetDosDealerMasterCompleted;
         /// <summary>
         /// Same background and dispatcher pattern as the brokerage sharing call, for the dealer
         /// master report. The result is delivered only through GetDosDealerMasterCompleted.
         /// </summary>
-        public void GetDosDealerMasterAsync(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState) {
+        public void GetDosDealerMasterAsync(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -98,13 +94,11 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<GetDosCashCompanyMasterCompletedEventArgs> GetDosCashCompanyMasterCompleted;
         /// <summary>
         /// Same pattern for the cash company master report. It adds ordering and code/name range
         /// filters, which are passed straight through in the same order on both paths.
         /// </summary>
-        public void GetDosCashCompanyMasterAsync(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName, object userState) {
+        public void GetDosCashCompanyMasterAsync(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -130,13 +124,11 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<GetDosTerminalBrokerageCompletedEventArgs> GetDosTerminalBrokerageCompleted;
         /// <summary>
         /// Same pattern for the terminal brokerage report. The parameter list is identical to the
         /// brokerage sharing call, so only the service method name tells the two apart.
         /// </summary>
-        public void GetDosTerminalBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState) {
+        public void GetDosTerminalBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -160,13 +152,11 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<GetDosCarryForwardBrokerageCompletedEventArgs> GetDosCarryForwardBrokerageCompleted;
         /// <summary>
         /// Same pattern for the carry forward brokerage report, with the same parameter list as the
         /// terminal and sharing calls.
         /// </summary>
-        public void GetDosCarryForwardBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState) {
+        public void GetDosCarryForwardBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -191,13 +181,11 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<GetDosTurnOverBrokerageCompletedEventArgs> GetDosTurnOverBrokerageCompleted;
         /// <summary>
         /// Same pattern for the turnover brokerage report. tcOptionType is the one extra filter. It
         /// sits just before the out parameter on the local path and last on the remote path.
         /// </summary>
-        public void GetDosTurnOverBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, object userState) {
+        public void GetDosTurnOverBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -221,12 +209,10 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<GetDosClientScripBrokerageCompletedEventArgs> GetDosClientScripBrokerageCompleted;
         /// <summary>
         /// Same pattern for the client scrip brokerage report.
         /// </summary>
-        public void GetDosClientScripBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState) {
+        public void GetDosClientScripBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -248,12 +234,10 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<GetDosOptionWriterBrokerageCompletedEventArgs> GetDosOptionWriterBrokerageCompleted;
         /// <summary>
         /// Same pattern for the option writer brokerage report.
         /// </summary>
-        public void GetDosOptionWriterBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState) {
+        public void GetDosOptionWriterBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -275,12 +259,10 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<GetDosConsolidatedScripBrokerageCompletedEventArgs> GetDosConsolidatedScripBrokerageCompleted;
         /// <summary>
         /// Same pattern for the consolidated scrip brokerage report.
         /// </summary>
-        public void GetDosConsolidatedScripBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState) {
+        public void GetDosConsolidatedScripBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -302,15 +284,13 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<GetDosClientControlCompletedEventArgs> GetDosClientControlCompleted;
         /// <summary>
         /// Same background and dispatcher pattern for the client control report. The long list is
         /// passed positionally and unchanged to either path. Many adjacent parameters share a type
         /// (int flags, string filters, DateTimes), so a reorder still compiles and sends values to
         /// the wrong slot.
         /// </summary>
-        public void GetDosClientControlAsync(DateTime tdStartdate, DateTime tdEnddate, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorefirmnumber, int tnIgnoresubbroker, DateTime tdSpandate, int tnApplycredit, int tnIncludebenbalance, DateTime tdPoadate, string tcFirmfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirstExch, string tcSecondExch, string tcThirdExch, string tcFourthExch, string tnOrderBy, int tnAscending, string tcFilterBy, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcFamilyfilter, string tcSubgroupfilter, string tcTeamleaderfilter, string tcIntroducerfilter, string tcRelmanagerfilter, string tcDealerfilter, DateTime tdMarketdate, int tnUptodate, string PreFinancialYear, int tnApprovedscrips, object userState) {
+        public void GetDosClientControlAsync(DateTime tdStartdate, DateTime tdEnddate, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorefirmnumber, int tnIgnoresubbroker, DateTime tdSpandate, int tnApplycredit, int tnIncludebenbalance, DateTime tdPoadate, string tcFirmfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirstExch, string tcSecondExch, string tcThirdExch, string tcFourthExch, string tnOrderBy, int tnAscending, string tcFilterBy, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcFamilyfilter, string tcSubgroupfilter, string tcTeamleaderfilter, string tcIntroducerfilter, string tcRelmanagerfilter, string tcDealerfilter, DateTime tdMarketdate, int tnUptodate, string PreFinancialYear, int tnApprovedscrips, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -340,13 +320,11 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<GetTurnoverCompletedEventArgs> GetTurnoverCompleted;
         /// <summary>
         /// Same pattern for the turnover report, with one difference: the service returns no output
         /// type. The completion args carry a one-element result array.
         /// </summary>
-        public void GetTurnoverAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, DateTime tdStartdate, DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, string tcFirmFilter, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchFilter, string tcDbfalias, string tcTransactiontype, string OptType, string tcSorting, string tcProductFilter, int tnEntireProduct, int tnIncludeotherincome, int tnTopXnumber, int tnMethodtype, string tcClientcode, object userState) {
+        public void GetTurnoverAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, DateTime tdStartdate, DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, string tcFirmFilter, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchFilter, string tcDbfalias, string tcTransactiontype, string OptType, string tcSorting, string tcProductFilter, int tnEntireProduct, int tnIncludeotherincome, int tnTopXnumber, int tnMethodtype, string tcClientcode, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -373,14 +351,12 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<getCrossmonthCompletedEventArgs> getCrossmonthCompleted;
         /// <summary>
         /// Same single-result pattern as GetTurnoverAsync, for the cross month report. The
         /// lowercase "get" prefix carries through to the event and event args names, and renaming
         /// one side breaks the pairing.
         /// </summary>
-        public void getCrossmonthAsync(int tnEntireDate, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, DateTime tdStartdate, DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, int tnPreviousyear, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirmFilter, string tcProductFilter, int tnInclstkprice, string tcSorting, string OptType, object userState) {
+        public void getCrossmonthAsync(int tnEntireDate, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, DateTime tdStartdate, DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, int tnPreviousyear, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirmFilter, string tcProductFilter, int tnInclstkprice, string tcSorting, string OptType, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -404,13 +380,11 @@ namespace FenraTo.ReportDataProxy {
                 }));
             });
         }
-
-        public event System.EventHandler<getExtraLeviesCompletedEventArgs> getExtraLeviesCompleted;
         /// <summary>
         /// Same single-result pattern for the extra levies report. tnProductcode is a string
         /// despite its prefix, and it is passed through as given.
         /// </summary>
-        public void getExtraLeviesAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, DateTime tdStartdate, DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirmFilter, int tnEntireproduct, string tnProductcode, object userState) {
+        public void getExtraLeviesAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, DateTime tdStartdate, DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirmFilter, int tnEntireproduct, string tnProductcode, object userState = null) {
             ThreadPool.QueueUserWorkItem(delegate (Object stateInfo) {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;

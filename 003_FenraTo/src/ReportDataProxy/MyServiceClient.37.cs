@@ -5,7 +5,7 @@ namespace FenraTo.ReportDataProxy {
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void getBulkdealdetailsDosFileAsync(string FileName, System.DateTime TransactionDate, string cOutputFileName, int tnNoOfCopies, string Settlement, string tcAction, string BulkTrades, bool RunDate, bool RunTime, object userState) {
+        public void getBulkdealdetailsDosFileAsync(string FileName, System.DateTime TransactionDate, string cOutputFileName, int tnNoOfCopies, string Settlement, string tcAction, string BulkTrades, bool RunDate, bool RunTime, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -30,7 +30,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void MergedContractAsync(string tcCashsettlementfilter, string tcFosettlementfilter, string tcSettlementfilter, string tcLedgerfilter, string tcDigitalfilter, string tcContractFilter, string tcBillChargesFilter, string tcClientfilter, string tcExchangefilter, System.DateTime tdTransactiondate, int tnPrintbouncedcontract, int tnOnlyfailures, int tnAnglselection, bool tlContbillcombine, string tcExchangeOperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcCliinstfilter, int tnIgnoreinstitution, string tcStartClientCode, string tcEndClientCode, int ExchangeWiseCont, string tcDeliverystatus, int tnPrintatHo, bool tblasttradedt, string UserName, string Password, string DataString, string FinancialYear, string FirmNumber, string ReportType, string ReportLocation, string tcDigitalprovider, string OptType, int tnNoofCopies, int tnGSTContract, int tnSegment, int tnEnableclearcorp, int tnExcludeGstclients, int tnOnlyQrcodeclients, object userState) {
+        public void MergedContractAsync(string tcCashsettlementfilter, string tcFosettlementfilter, string tcSettlementfilter, string tcLedgerfilter, string tcDigitalfilter, string tcContractFilter, string tcBillChargesFilter, string tcClientfilter, string tcExchangefilter, System.DateTime tdTransactiondate, int tnPrintbouncedcontract, int tnOnlyfailures, int tnAnglselection, bool tlContbillcombine, string tcExchangeOperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcCliinstfilter, int tnIgnoreinstitution, string tcStartClientCode, string tcEndClientCode, int ExchangeWiseCont, string tcDeliverystatus, int tnPrintatHo, bool tblasttradedt, string UserName, string Password, string DataString, string FinancialYear, string FirmNumber, string ReportType, string ReportLocation, string tcDigitalprovider, string OptType, int tnNoofCopies, int tnGSTContract, int tnSegment, int tnEnableclearcorp, int tnExcludeGstclients, int tnOnlyQrcodeclients, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -59,7 +59,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void GenerateEntirePdfAsync(string FileName, string Date, System.Collections.Generic.List<string> DataFile, bool PrintInlandLetter, string AlterNateColor, int pMCSFormat, System.Collections.Generic.List<string> Parameters, string FinanceBalFilePath, int tnGSTContract, string tcExchange, int tnOriginalCopy, int tnSingleHeader, object userState) {
+        public void GenerateEntirePdfAsync(string FileName, string Date, System.Collections.Generic.List<string> DataFile, bool PrintInlandLetter, string AlterNateColor, int pMCSFormat, System.Collections.Generic.List<string> Parameters, string FinanceBalFilePath, int tnGSTContract, string tcExchange, int tnOriginalCopy, int tnSingleHeader, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       string ___mReturn = null;
@@ -82,7 +82,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void MarginDeclEntirePDFAsync(System.Collections.Generic.List<string> tcFileName, string tcTelnoFen, System.DateTime tdTranDate, string lcOutputFormat, int tnPOAValue, int tnPPOAValue, int tnExposureMargin, int tnHairCutApply, int tnScripVarMargin, int tnCustomFormat, int tnMasterAsAddition, string tcBlackColour, string tcSpecialMessage, int tnLatestCircular, object userState) {
+        public void MarginDeclEntirePDFAsync(System.Collections.Generic.List<string> tcFileName, string tcTelnoFen, System.DateTime tdTranDate, string lcOutputFormat, int tnPOAValue, int tnPPOAValue, int tnExposureMargin, int tnHairCutApply, int tnScripVarMargin, int tnCustomFormat, int tnMasterAsAddition, string tcBlackColour, string tcSpecialMessage, int tnLatestCircular, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       string ___mReturn = null;
@@ -107,7 +107,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void getWeeklyLedgerEntirePDFAsync(string tcClientXMLFile, string tcClientCode, string tcClientcodefilter, System.DateTime tdStartDate, System.DateTime tdEndDate, string PreFinancialYear, int tnVirtualLedger, int tnPrintonlybounced, int tnPrintonlyFailures, System.DateTime tdTransactiondate, int tnIgnoreeconfirm, object userState) {
+        public void getWeeklyLedgerEntirePDFAsync(string tcClientXMLFile, string tcClientCode, string tcClientcodefilter, System.DateTime tdStartDate, System.DateTime tdEndDate, string PreFinancialYear, int tnVirtualLedger, int tnPrintonlybounced, int tnPrintonlyFailures, System.DateTime tdTransactiondate, int tnIgnoreeconfirm, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       string ___mReturn = null;
@@ -132,7 +132,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void CreateZipAsync(System.Collections.Generic.List<string> arr, object userState) {
+        public void CreateZipAsync(System.Collections.Generic.List<string> arr, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       string ___mReturn = null;
@@ -157,7 +157,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void StockRegisterDataAsync(int tnEntireClient, int tnEntireBranch, int tnEntireDP, string tcClientCode, string tcBranchFilter, string tcDpCode, string tcDPID, string tcPoolTransaction, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnCorporateAction, string CalledFrom, int tnEntirescrip, string tcScripfilter, object userState) {
+        public void StockRegisterDataAsync(int tnEntireClient, int tnEntireBranch, int tnEntireDP, string tcClientCode, string tcBranchFilter, string tcDpCode, string tcDPID, string tcPoolTransaction, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnCorporateAction, string CalledFrom, int tnEntirescrip, string tcScripfilter, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -185,7 +185,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void DosStockRegisterAsync(string cZipFileName, string calledFor, int tnCopies, string CompName, string TranDate, string LedgerDate, object userState) {
+        public void DosStockRegisterAsync(string cZipFileName, string calledFor, int tnCopies, string CompName, string TranDate, string LedgerDate, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -210,7 +210,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void GenerateClientStockRegisterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string telnoFen, System.Collections.Generic.List<string> filename, int clientWise, string Address1, string address2, string FinYear, string icExchangeFormat, object userState) {
+        public void GenerateClientStockRegisterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string telnoFen, System.Collections.Generic.List<string> filename, int clientWise, string Address1, string address2, string FinYear, string icExchangeFormat, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -235,7 +235,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void GetDosDirectClientMasterAsync(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, object userState) {
+        public void GetDosDirectClientMasterAsync(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -264,7 +264,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void WinReportUserAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState) {
+        public void WinReportUserAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -292,7 +292,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void WinReportGroupAuditAsync(object userState) {
+        public void WinReportGroupAuditAsync(object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -317,7 +317,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void WinReportProfileAuditAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState) {
+        public void WinReportProfileAuditAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -345,7 +345,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void WinRepoProfileDetailsAsync(object userState) {
+        public void WinRepoProfileDetailsAsync(object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -370,7 +370,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void WinUserAuditRepDeatailsAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState) {
+        public void WinUserAuditRepDeatailsAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;
@@ -398,7 +398,7 @@ namespace FenraTo.ReportDataProxy {
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void GroupAuditWinReportAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState) {
+        public void GroupAuditWinReportAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState = null) {
                 new System.Threading.Thread(() => { 
                                                       Exception ___Exception = null;
                                                       Model.clsZipFile ___mReturn = null;

@@ -1,80 +1,11 @@
 namespace FenraTo.ReportDataProxy {
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
-
-        /// <summary>
-        /// Runs the group audit report on a thread-pool task and raises
-        /// GroupAuditWinReportCompleted on the WPF dispatcher. The call returns at once. The caller
-        /// learns of success or failure only through the event, never through an exception from
-        /// this method.
-        /// </summary>
-        public void GroupAuditWinReportAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState) {
-            System.Threading.Tasks.Task.Factory.StartNew(() =>
-            {
-                // Both locals are captured by the dispatcher lambda below, so they must be
-                // assigned before the try. If the report call throws, the handler receives exactly
-                // these initial values: a null file and an empty output type.
-                Model.clsZipFile mResult = null;
-                string p_OutputType = string.Empty;
-
-                // Holds any failure from either path. It is handed to the event args as the error,
-                // rather than rethrown, because an exception escaping a task would never reach the
-                // user-interface thread.
-                System.Exception _Exception = null;
-                
-                try
-                {
-                    // When TwoTier is set, the report is built in this process by the service
-                    // implementation itself, acting for CurrentUserObj. Otherwise it goes through
-                    // a remote WCF client. Both branches must leave mResult and p_OutputType
-                    // filled in the same way, because the completion code below does not know
-                    // which path ran.
-                    if (TwoTier)
-                    {
-                        // A fresh service instance is made for every call, so no state is carried
-                        // between reports on the in-process path.
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.GroupAuditWinReport(ChkDate, DtFrom, DtTo, out p_OutputType);
-                    }
-                    else
-                    {
-                        // The remote proxy's operation takes its out parameter first, while the
-                        // in-process method takes it last. The two calls must be kept in step by
-                        // name, not by position, when either signature changes.
-                        MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
-                        mResult = ss.GroupAuditWinReport(out p_OutputType, ChkDate, DtFrom, DtTo);
-                    }
-                }
-                catch (System.Exception ex)
-                {
-                    _Exception = ex;
-                }
-
-                // BeginInvoke queues the handler and does not wait for it, so the task ends
-                // without blocking on the user-interface thread. A handler that is slow or throws
-                // runs on the dispatcher, not on this task.
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-                    {
-                        // The event is read on the dispatcher thread at the moment the handler
-                        // runs, not when the report was started. A handler that subscribes while
-                        // the report is still running is still called.
-                        if ((this.GroupAuditWinReportCompleted != null)) {
-                            // The order of this array is the contract with
-                            // GroupAuditWinReportCompletedEventArgs: index 0 is the file and index
-                            // 1 is the output type. Cancellation is always reported as false
-                            // because these calls cannot be cancelled.
-                            this.GroupAuditWinReportCompleted(this, new GroupAuditWinReportCompletedEventArgs(new object[] {
-                                    mResult,
-                            p_OutputType}, _Exception, false, userState));
-                        }
-                    }));
-            });
-        }
         
         /// <summary>
         /// Same background and dispatcher pattern as GroupAuditWinReportAsync, for the user-login
         /// report. On failure the handler gets a null file and an empty output type.
         /// </summary>
-        public void WinRepUserLoginAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState) {
+        public void WinRepUserLoginAsync(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -118,7 +49,7 @@ namespace FenraTo.ReportDataProxy {
         /// Runs billplusfinance for the given date range in the background. The event carries a
         /// single result: the file, or null if the call failed.
         /// </summary>
-        public void billplusfinanceAsync(System.DateTime dtStartDate, System.DateTime dtEndDate, object userState) {
+        public void billplusfinanceAsync(System.DateTime dtStartDate, System.DateTime dtEndDate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -157,7 +88,7 @@ namespace FenraTo.ReportDataProxy {
         /// System.DateTime type inside this method, which is why other methods here spell the type
         /// out in full. Any DateTime value used here must be written as System.DateTime.
         /// </summary>
-        public void getBillFinancialFileAsync(string cOutputFileName, string DateTime, int tnNoOfCopies, string Telnofen, string tcAction, int SummaryReport, string FileName, object userState) {
+        public void getBillFinancialFileAsync(string cOutputFileName, string DateTime, int tnNoOfCopies, string Telnofen, string tcAction, int SummaryReport, string FileName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -204,7 +135,7 @@ namespace FenraTo.ReportDataProxy {
         /// Stamp charges report. Besides the file, it returns the report file name through an out
         /// parameter, which is delivered as the second result.
         /// </summary>
-        public void StampChargesAsync(int tnEntireExchange, string tcExchange, string tcStateselection, System.DateTime StartDate, System.DateTime EndDate, string OptionName, int tnBondstampcharges, int tnIncludeauction, object userState) {
+        public void StampChargesAsync(int tnEntireExchange, string tcExchange, string tcStateselection, System.DateTime StartDate, System.DateTime EndDate, string OptionName, int tnBondstampcharges, int tnIncludeauction, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -249,7 +180,7 @@ namespace FenraTo.ReportDataProxy {
         /// State stamp charges journal. It has three outputs: the returned file plus two out files.
         /// All three are passed to the handler in a fixed order.
         /// </summary>
-        public void statestampchargesjvAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, string tcSeriescode, string tcSeriestag, int tnEntireexchange, string tcExchcode, string tcExchangeoperation, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, System.DateTime tdJournaldate, int tnAngleselection, int tnBondstampcharges, int tnIncludeauction, string OptionName, int lnEntireZone, string lcZone, int lnEntireBranch, string lcBranch, int lnEntireRegion, string lcRegion, int tnFinancePosting, object userState)
+        public void statestampchargesjvAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, string tcSeriescode, string tcSeriestag, int tnEntireexchange, string tcExchcode, string tcExchangeoperation, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, System.DateTime tdJournaldate, int tnAngleselection, int tnBondstampcharges, int tnIncludeauction, string OptionName, int lnEntireZone, string lcZone, int lnEntireBranch, string lcBranch, int lnEntireRegion, string lcRegion, int tnFinancePosting, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -324,7 +255,7 @@ namespace FenraTo.ReportDataProxy {
         /// Cash segment file. The string parameter named DateTime hides System.DateTime here, so
         /// the date range parameters are written with the full type name.
         /// </summary>
-        public void getCashSegmentFileAsync(string cOutputFileName, string DateTime, int tnNoOfCopies, string Telnofen, string tcAction, string FileName, System.DateTime StartDate, System.DateTime EndDate, string OptionName, string COState, object userState) {
+        public void getCashSegmentFileAsync(string cOutputFileName, string DateTime, int tnNoOfCopies, string Telnofen, string tcAction, string FileName, System.DateTime StartDate, System.DateTime EndDate, string OptionName, string COState, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -371,7 +302,7 @@ namespace FenraTo.ReportDataProxy {
         /// Excise tax payable report. The Entire flags are passed through as ints next to their
         /// matching filter strings, in the same order on both paths.
         /// </summary>
-        public void getExciseTaxPayableAsync(int tnAngleSelection, System.DateTime ldStartDate, System.DateTime ldEndDate, int lnEntireExchange, string lcExchange, string lcMainstring, string lcSubstring, int lnEntireZone, string lcZone, int lnEntireBranch, string lcBranch, int lnEntireRegion, string lcRegion, object userState) {
+        public void getExciseTaxPayableAsync(int tnAngleSelection, System.DateTime ldStartDate, System.DateTime ldEndDate, int lnEntireExchange, string lcExchange, string lcMainstring, string lcSubstring, int lnEntireZone, string lcZone, int lnEntireBranch, string lcBranch, int lnEntireRegion, string lcRegion, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -421,7 +352,7 @@ namespace FenraTo.ReportDataProxy {
         /// Excise file export. The string DateTime parameter hides the type, as in
         /// getBillFinancialFileAsync.
         /// </summary>
-        public void getExciseFileAsync(string cOutputFileName, string DateTime, int tnNoOfCopies, string Telnofen, string tcAction, string FileName, System.DateTime StartDate, System.DateTime EndDate, object userState) {
+        public void getExciseFileAsync(string cOutputFileName, string DateTime, int tnNoOfCopies, string Telnofen, string tcAction, string FileName, System.DateTime StartDate, System.DateTime EndDate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -468,7 +399,7 @@ namespace FenraTo.ReportDataProxy {
         /// strings. On failure the handler sees null at index 1 and empty strings at indexes 2 and
         /// 3.
         /// </summary>
-        public void getGSTTaxPayableAsync(int tnAngleSelection, System.DateTime ldStartDate, System.DateTime ldEndDate, int lnEntireExchange, string lcExchange, string lcMainstring, string lcSubstring, int lnEntireZone, string lcZone, int lnEntireBranch, string lcBranch, int lnEntireRegion, string lcRegion, int tnFinancePosting, string CsvFileName, object userState) {
+        public void getGSTTaxPayableAsync(int tnAngleSelection, System.DateTime ldStartDate, System.DateTime ldEndDate, int lnEntireExchange, string lcExchange, string lcMainstring, string lcSubstring, int lnEntireZone, string lcZone, int lnEntireBranch, string lcBranch, int lnEntireRegion, string lcRegion, int tnFinancePosting, string CsvFileName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -534,7 +465,7 @@ namespace FenraTo.ReportDataProxy {
         /// GST tax export, which takes the three XML file names. The output file name comes back
         /// through an out parameter and starts as null, so it is null on failure.
         /// </summary>
-        public void getGSTTaxExportAsync(int tnAngleSelection, string tcXMLFileName, string tcJvXmlfile, string tcB2cxmlfile, object userState) {
+        public void getGSTTaxExportAsync(int tnAngleSelection, string tcXMLFileName, string tcJvXmlfile, string tcB2cxmlfile, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -581,7 +512,7 @@ namespace FenraTo.ReportDataProxy {
         /// <summary>
         /// Percentage of exchange turnover for the date range. It has a single file result.
         /// </summary>
-        public void getPercOfExchTurnAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, object userState) {
+        public void getPercOfExchTurnAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -621,7 +552,7 @@ namespace FenraTo.ReportDataProxy {
         /// DOS-format version of the exchange turnover percentage report. The arguments are passed
         /// in the same order on both paths.
         /// </summary>
-        public void getDOSPercOfExchAsync(string tcOutputFileName, int noOfCopies, string tcAction, string lcFileName, System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, object userState) {
+        public void getDOSPercOfExchAsync(string tcOutputFileName, int noOfCopies, string tcAction, string lcFileName, System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -666,7 +597,7 @@ namespace FenraTo.ReportDataProxy {
         /// are passed through unchanged. The date range is used together with lnEntireDate as the
         /// service decides.
         /// </summary>
-        public void getDOSLienFundAsync(string tcOutputFileName, int noOfCopies, string tcAction, string FileName, int lnEntireDate, System.DateTime ldStartDate, System.DateTime ldEndDate, string tcOrderBy, string OptionName, int MissingPAN, int tnAcrosssegment, object userState) {
+        public void getDOSLienFundAsync(string tcOutputFileName, int noOfCopies, string tcAction, string FileName, int lnEntireDate, System.DateTime ldStartDate, System.DateTime ldEndDate, string tcOrderBy, string OptionName, int MissingPAN, int tnAcrosssegment, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -714,7 +645,7 @@ namespace FenraTo.ReportDataProxy {
         /// Lien fund report with the same filters as getDOSLienFundAsync but without the output
         /// file arguments.
         /// </summary>
-        public void getLienFundTrAsync(int lnEntireDate, System.DateTime ldStartDate, System.DateTime ldEndDate, string tcOrderBy, string OptionName, int MissingPAN, int tnAcrosssegment, object userState) {
+        public void getLienFundTrAsync(int lnEntireDate, System.DateTime ldStartDate, System.DateTime ldEndDate, string tcOrderBy, string OptionName, int MissingPAN, int tnAcrosssegment, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -757,7 +688,7 @@ namespace FenraTo.ReportDataProxy {
         /// <summary>
         /// Bank DOS file. It has a single file result and the same argument order on both paths.
         /// </summary>
-        public void getBankDosFileAsync(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, string lcSubString, object userState) {
+        public void getBankDosFileAsync(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, string lcSubString, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 Model.clsZipFile mResult = null;
@@ -799,7 +730,7 @@ namespace FenraTo.ReportDataProxy {
         /// Beneficiary holding report filtered by exchange, branch, region and zone, each with its
         /// own Entire flag.
         /// </summary>
-        public void getBeneficiaryholdingAsync(int tnEntireexchange, string tcExchange, System.DateTime tdTransactiondate, string tcBeneficiaryfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate, object userState)
+        public void getBeneficiaryholdingAsync(int tnEntireexchange, string tcExchange, System.DateTime tdTransactiondate, string tcBeneficiaryfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate, object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {

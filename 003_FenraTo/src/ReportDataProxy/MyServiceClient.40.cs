@@ -15,7 +15,7 @@ namespace FenraTo.ReportDataProxy
         /// result or the failure is delivered only through the matching Completed event, never
         /// through a return value or a thrown exception.
         /// </summary>
-        public void GetRunningBalanceNameAsync(Model.RunningBalanceCriteria objRunningBalanceCriteria, object userState)
+        public void GetRunningBalanceNameAsync(Model.RunningBalanceCriteria objRunningBalanceCriteria, object userState = null)
         {
             // Application.Current must be non-null when this is called, because both the work and
             // the completion are queued on its dispatcher. BeginInvoke only queues the delegate,
@@ -68,7 +68,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void ExportRunningBalanceAsync(Model.RunningBalanceCriteria objRunningBalanceCriteria, object userState)
+        public void ExportRunningBalanceAsync(Model.RunningBalanceCriteria objRunningBalanceCriteria, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -97,7 +97,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void DownloadFileAsync(string FileName, object userState)
+        public void DownloadFileAsync(string FileName, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -128,7 +128,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void DownloadFileWebAsync(string FileName, object userState)
+        public void DownloadFileWebAsync(string FileName, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -157,7 +157,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void GlobalArbitrageAsync(System.DateTime dtUpdateDate, System.DateTime dtMarketDate, string OptionName, object userState)
+        public void GlobalArbitrageAsync(System.DateTime dtUpdateDate, System.DateTime dtMarketDate, string OptionName, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -186,7 +186,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void GlobalArbitrageDosAsync(string FileName, System.DateTime dtUpdateDate, System.DateTime dtMarketDate, string ctxtFileName, string tcAction, int tnNoOfCopies, string RunDate, string RunTime, string OptionName, object userState)
+        public void GlobalArbitrageDosAsync(string FileName, System.DateTime dtUpdateDate, System.DateTime dtMarketDate, string ctxtFileName, string tcAction, int tnNoOfCopies, string RunDate, string RunTime, string OptionName, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -215,7 +215,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void DosNbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, string tcPoaFirmnumber, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnFileType, int tncopies, string tcfilename, int OrderBy, int tnTransfermodeclearance, object userState)
+        public void DosNbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, string tcPoaFirmnumber, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnFileType, int tncopies, string tcfilename, int OrderBy, int tnTransfermodeclearance, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -252,7 +252,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void StockstoUnpledgeAsync(string tcMainString, string tcSubstring, string tcExchangecode, string tcBooktypecode, int tnStartsettlement, string tcNodelfilter, string tcPhysicalfilter, string tcDematfilter, string tcSettlementfilter, string tcDpid, System.DateTime tdHoldingupto, string tcBentopoolFilter, int tnShortagebuffer, object userState)
+        public void StockstoUnpledgeAsync(string tcMainString, string tcSubstring, string tcExchangecode, string tcBooktypecode, int tnStartsettlement, string tcNodelfilter, string tcPhysicalfilter, string tcDematfilter, string tcSettlementfilter, string tcDpid, System.DateTime tdHoldingupto, string tcBentopoolFilter, int tnShortagebuffer, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -281,7 +281,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void SecuritiesFirmDosAsync(string FileName, string TransactionText, string ExpectedText, string ctxtFileName, string tcAction, int tnNoOfCopies, string RunDate, string RunTime, object userState)
+        public void SecuritiesFirmDosAsync(string FileName, string TransactionText, string ExpectedText, string ctxtFileName, string tcAction, int tnNoOfCopies, string RunDate, string RunTime, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -310,7 +310,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void getWinActualprofitlossAsync(Model.ModTurnoverSC _ActualprofitlossParam, string OptType, bool PDFTF, object userState)
+        public void getWinActualprofitlossAsync(Model.ModTurnoverSC _ActualprofitlossParam, string OptType, bool PDFTF, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -344,7 +344,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void getWinActualprofitloss4PreviewAsync(Model.ModTurnoverSC _ActualprofitlossParam, string OptType, bool PDFTF, object userState)
+        public void getWinActualprofitloss4PreviewAsync(Model.ModTurnoverSC _ActualprofitlossParam, string OptType, bool PDFTF, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -379,7 +379,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void DeliveryPositionAsync(string tcDematsettlementfilter, string tcClientfilter, string tcScripfilter, string tcMainstring, string tcSubstring, string tcNodelfilter, string tcPhysicalfilter, string tcDematfilter, string tcSettlementfilter, string OptionType, string tcStartclientname, string tcEndclientname, string tcStartclientcode, string tcEndclientcode, string tcStartscripcode, string tcEndscripcode, string tcStartscripname, string tcEndscripname, string DeliveryStatus, object userState)
+        public void DeliveryPositionAsync(string tcDematsettlementfilter, string tcClientfilter, string tcScripfilter, string tcMainstring, string tcSubstring, string tcNodelfilter, string tcPhysicalfilter, string tcDematfilter, string tcSettlementfilter, string OptionType, string tcStartclientname, string tcEndclientname, string tcStartclientcode, string tcEndclientcode, string tcStartscripcode, string tcEndscripcode, string tcStartscripname, string tcEndscripname, string DeliveryStatus, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -411,7 +411,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void getDeliveryPositionDosFileAsync(string tcDematsettlementfilter, string NoCopies, string SendOutputto, string tcMainstring, string tcSubstring, string tcNodelfilter, string tcPhysicalfilter, string tcDematfilter, string tcSettlementfilter, string OptionType, string tcStartclientname, string tcEndclientname, string tcStartclientcode, string tcEndclientcode, string tcStartscripcode, string tcEndscripcode, string tcStartscripname, string tcEndscripname, System.DateTime DtTrans, bool IsPageSkip, string DeliveryStatus, object userState)
+        public void getDeliveryPositionDosFileAsync(string tcDematsettlementfilter, string NoCopies, string SendOutputto, string tcMainstring, string tcSubstring, string tcNodelfilter, string tcPhysicalfilter, string tcDematfilter, string tcSettlementfilter, string OptionType, string tcStartclientname, string tcEndclientname, string tcStartclientcode, string tcEndclientcode, string tcStartscripcode, string tcEndscripcode, string tcStartscripname, string tcEndscripname, System.DateTime DtTrans, bool IsPageSkip, string DeliveryStatus, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -443,7 +443,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void ExportDeliveryPositionAsync(Model.DelSharesDematCriteria objDelSharesDematCriteria, string FileName, object userState)
+        public void ExportDeliveryPositionAsync(Model.DelSharesDematCriteria objDelSharesDematCriteria, string FileName, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -472,7 +472,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void getStockAgeingAsync(int tnEntireexchange, string tcExchange, System.DateTime tdHoldingdate, string tcBeneficiaryfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate, object userState)
+        public void getStockAgeingAsync(int tnEntireexchange, string tcExchange, System.DateTime tdHoldingdate, string tcBeneficiaryfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -501,7 +501,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void PledgeInstructionAsync(int tnEntireserial, int tnStartserialno, int tnEndserialno, System.DateTime tdExecutiondate, System.DateTime tdMarketdate, object userState)
+        public void PledgeInstructionAsync(int tnEntireserial, int tnStartserialno, int tnEndserialno, System.DateTime tdExecutiondate, System.DateTime tdMarketdate, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {
@@ -530,7 +530,7 @@ namespace FenraTo.ReportDataProxy
             });
         }
 
-        public void getPledgeeInstructionDosFileAsync(string Depositor, string DPID, string FileName, System.DateTime ExecutionDate, string cOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState)
+        public void getPledgeeInstructionDosFileAsync(string Depositor, string DPID, string FileName, System.DateTime ExecutionDate, string cOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState = null)
         {
             Application.Current.Dispatcher.BeginInvoke((Action)delegate
             {

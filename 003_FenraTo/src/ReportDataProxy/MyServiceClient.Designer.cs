@@ -3,7 +3,7 @@ namespace FenraTo.ReportDataProxy {
     
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
 
-        public async void getPledgeHoldingAsync(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, object userState)
+        public async void getPledgeHoldingAsync(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -33,7 +33,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void getBenTransactionstmtAsync(int tnEntireexchange, string tcExchange, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBeneficiaryfilter, int tnInclDirectpayout, string tcUploadTrantype, string tcScripfilter, string tcClientfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, string tcOptionType, System.DateTime tdMarketdate, int tnIncludenotionalentries, object userState)
+        public async void getBenTransactionstmtAsync(int tnEntireexchange, string tcExchange, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBeneficiaryfilter, int tnInclDirectpayout, string tcUploadTrantype, string tcScripfilter, string tcClientfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, string tcOptionType, System.DateTime tdMarketdate, int tnIncludenotionalentries, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -63,7 +63,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void getDosDematregisterAsync(string tcSettlementfilter, string tcTransactiontype, System.DateTime tdTransactiondate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcScripfilter, string tcClientfilter, bool IsZoom, object userState)
+        public async void getDosDematregisterAsync(string tcSettlementfilter, string tcTransactiontype, System.DateTime tdTransactiondate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcScripfilter, string tcClientfilter, bool IsZoom, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -94,7 +94,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void getDosPledgeRegisterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, string tcOrderdataby, int tncopies, string tcfilename, string OptionType, int tnOnlyError, object userState)
+        public async void getDosPledgeRegisterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, string tcOrderdataby, int tncopies, string tcfilename, string OptionType, int tnOnlyError, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -125,7 +125,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void getDosNBFCRegisterAsync(System.DateTime tdTransactionDate, string tcExchangBooktype, string tcSettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState)
+        public async void getDosNBFCRegisterAsync(System.DateTime tdTransactionDate, string tcExchangBooktype, string tcSettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -156,7 +156,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void getDosNotionalRegisterAsync(System.DateTime tdTransactionDate, string tcExchangBooktype, string tcSettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState)
+        public async void getDosNotionalRegisterAsync(System.DateTime tdTransactionDate, string tcExchangBooktype, string tcSettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -187,7 +187,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void GetNbfcLettersAsync(System.DateTime todayDate, string tcNbfcFirmnumber, int tnUserdefined, object userState)
+        public async void GetNbfcLettersAsync(System.DateTime todayDate, string tcNbfcFirmnumber, int tnUserdefined, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -217,7 +217,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void ExportNBFCPLedgeeRptAsync(string FName, string TelnoFen, string PANNumber, System.DateTime dtTodayDate, object userState)
+        public async void ExportNBFCPLedgeeRptAsync(string FName, string TelnoFen, string PANNumber, System.DateTime dtTodayDate, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -247,7 +247,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void getPOAIdeDosFileAsync(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState)
+        public async void getPOAIdeDosFileAsync(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -277,7 +277,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void getPOAIdMasterAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState)
+        public async void getPOAIdMasterAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -308,7 +308,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void getDosArbitrageSmryAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdMarketdate, System.DateTime tdProfitStartdate, System.DateTime tdProfitEnddate, System.DateTime tdProfitmarketdate, int tnAngleselection, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState)
+        public async void getDosArbitrageSmryAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdMarketdate, System.DateTime tdProfitStartdate, System.DateTime tdProfitEnddate, System.DateTime tdProfitmarketdate, int tnAngleselection, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState = null)
         {            
                 await System.Threading.Tasks.Task.Run(() =>
                 {
@@ -339,7 +339,7 @@ namespace FenraTo.ReportDataProxy {
                 });
         }
 
-        public async void getDosActualProfitLossAsync(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, System.DateTime tdMarketdate, object userState)
+        public async void getDosActualProfitLossAsync(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, System.DateTime tdMarketdate, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -371,7 +371,7 @@ namespace FenraTo.ReportDataProxy {
 
         }
 
-        public async void getWindowRptdemattransAsync(string tcDatacriteria, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIncludebeneficiary, int tnEntireexchange, string tcExchangecode, int tnConfirmationStment, int tnFileType, int tncopies, string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, bool PdfTF, object userState)
+        public async void getWindowRptdemattransAsync(string tcDatacriteria, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIncludebeneficiary, int tnEntireexchange, string tcExchangecode, int tnConfirmationStment, int tnFileType, int tncopies, string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, bool PdfTF, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -404,7 +404,7 @@ namespace FenraTo.ReportDataProxy {
 
         }
 
-        public async void getDosContractregisterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, int OrderBy, object userState)
+        public async void getDosContractregisterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, int OrderBy, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {
@@ -435,7 +435,7 @@ namespace FenraTo.ReportDataProxy {
             });
         }
 
-        public async void getDosBasketAsync(string tcFilename, System.DateTime tdTransactiondate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState)
+        public async void getDosBasketAsync(string tcFilename, System.DateTime tdTransactiondate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState = null)
         {
             await System.Threading.Tasks.Task.Run(() =>
             {

@@ -969,102 +969,12 @@ namespace FenraTo.SystemSupportProxy {
             }
         }
     }
-    
-    public class GetDBAUsersCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public GetDBAUsersCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-    }
-    
-    public class GetDBAUserDetailsCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public GetDBAUserDetailsCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-    }
-    
-    public class GetIeuserCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public GetIeuserCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-    }
-    
-    public class GetIeBrokCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public GetIeBrokCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-    }
-    
-    public class GetBrokMastCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public GetBrokMastCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-    }
-    
-    public class GetMachconfigureDetailsCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public GetMachconfigureDetailsCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-    }
+
+
+
+
+
+
     
     public class UpdateUserBranchMasterCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
         
@@ -1113,96 +1023,11 @@ namespace FenraTo.SystemSupportProxy {
             }
         }
     }
-    
-    public class GetMasterDetailsCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public GetMasterDetailsCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-    }
-    
-    public class GetSubCodesDetailsCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public GetSubCodesDetailsCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-    }
-    
-    public class getBankrecoimportDetailCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public getBankrecoimportDetailCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-    }
-    
-    public class BankstmtimpoCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public BankstmtimpoCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-    }
-    
-    public class getExchDetailsCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        
-        private object[] results;
-        
-        public getExchDetailsCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
-                base(error, cancelled, userState) {
-            this.results = results;
-        }
-        
-        public Model.clsZipFile Result {
-            get {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-        
-        /// <summary>
-        /// Slot 1 holds a list of sample file entries. It is null if the service sent none, and it
-        /// is returned without a copy.
-        /// </summary>
-        public System.Collections.Generic.List<Model.SampleFiles> loSampleFile {
-            get {
-                return ((System.Collections.Generic.List<Model.SampleFiles>)(this.results[1]));
-            }
-        }
-    }
+
+
+
+
+
     
     public class GetClMktRateImportCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
         

@@ -8,31 +8,6 @@ namespace FenraTo.ServiceReference1
     public partial class Service1Client : System.ServiceModel.ClientBase<FenraTo.ServiceReference1.Service1>, FenraTo.ServiceReference1.Service1 {
         
         /// <summary>
-        /// Each method here returns as soon as the work is queued on the Task Parallel Library. The
-        /// Task from StartNew is not kept, so the caller gets no handle to wait on, cancel or
-        /// inspect. Any exception thrown inside stays in that Task. StartNew without a scheduler
-        /// uses TaskScheduler.Current, so a call made from inside a task on a UI scheduler queues
-        /// the work on that scheduler too.
-        /// </summary>
-        public void LD_ClientinactiveAsync(int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntirebranch, string tcBranchcode, string tcSegment, System.DateTime tdTodaydate, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string tcColCaption, string tcOperationType, string tcFilePath, string p_Error, int tnAcrosssegment, object userState = null) {
-            // The lambda captures the parameters as they are at call time, so changes the caller
-            // makes to its own variables afterwards do not reach the job. userState is captured as
-            // a reference and passed through unchanged.
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.RunLD_Clientinactive(tnEntiredate, tdStartdate, tdEnddate, tnEntirebranch, tcBranchcode, tcSegment, tdTodaydate, tcDatastring, tcUserid, tcUserpass, tcFirmnumber, tcFinancialyear, tcColCaption, tcOperationType, tcFilePath, p_Error, tnAcrosssegment, userState));
-        }
-        
-        /// <summary>
-        /// Here tnAcrosssegment comes before p_Error, but LD_ClientinactiveAsync takes them the
-        /// other way round. Named arguments avoid mixing them up between the two methods.
-        /// </summary>
-        public void LD_TradingStatisticsAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, string tcBackend, string tcSegment, string tcMainstring, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string tcColCaption, string tcOperationType, string tcFilePath, int tnAcrosssegment, string p_Error, object userState = null) {
-            // The arguments are forwarded in the declared order. Many neighbours share a type,
-            // such as the date pairs and the string credentials, so swapping two of them still
-            // compiles and sends the wrong values.
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.RunLD_TradingStatistics(tdStartdate, tdEnddate, tnDatasessionid, tcBackend, tcSegment, tcMainstring, tcDatastring, tcUserid, tcUserpass, tcFirmnumber, tcFinancialyear, tcColCaption, tcOperationType, tcFilePath, tnAcrosssegment, p_Error, userState));
-        }
-        
-        /// <summary>
         /// This signature matches MalphodoAsync up to tnCreatedate. After that it takes
         /// tnTransfermodeclearance and tnAgeinginallbucket, where MalphodoAsync takes tnDefSqOff.
         /// Callers that leave out the trailing optionals send empty strings and zeros.

@@ -10,7 +10,7 @@ namespace FenraTo.ServiceReference1 {
         /// returned task ends once the completion is queued, not once a handler has run, so
         /// awaiting it does not mean the event has fired.
         /// </summary>
-        public System.Threading.Tasks.Task LD_AutoPSGLInterfaceAsync(string p_Str, string tcFinancialyear, string srvSendEmailDet, string p_Error, object userState) {
+        public System.Threading.Tasks.Task LD_AutoPSGLInterfaceAsync(string p_Str, string tcFinancialyear, string srvSendEmailDet, string p_Error, object userState = null) {
             // StartNew queues this work on the thread pool, so nothing inside may touch WPF
             // controls directly. Everything bound for the UI goes through the dispatcher below.
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
@@ -64,7 +64,7 @@ namespace FenraTo.ServiceReference1 {
         /// Same pattern as the ledger interface above. The service message comes back through
         /// p_msg, and the result here is a string rather than a zip file.
         /// </summary>
-        public System.Threading.Tasks.Task AutoCashBankAsync(string p_ComionStr, string p_LoginDet, string p_Str, string p_UserName, string p_Password, string lcDataString, string tcFirmnumber, string tcFinancialyear, string p_msg, object userState) {
+        public System.Threading.Tasks.Task AutoCashBankAsync(string p_ComionStr, string p_LoginDet, string p_Str, string p_UserName, string p_Password, string lcDataString, string tcFirmnumber, string tcFinancialyear, string p_msg, object userState = null) {
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -99,7 +99,7 @@ namespace FenraTo.ServiceReference1 {
         /// Saves a payment request through bllService1 or the remote service. The error text comes
         /// back in p_Error next to the string result.
         /// </summary>
-        public System.Threading.Tasks.Task LD_PayrequestSaveAsync(string p_ComionStr, string p_Str, string lcDataString, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState) {
+        public System.Threading.Tasks.Task LD_PayrequestSaveAsync(string p_ComionStr, string p_Str, string lcDataString, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState = null) {
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -132,7 +132,7 @@ namespace FenraTo.ServiceReference1 {
         /// bllPaymentRequest.setPaymentRequestModi while the remote branch calls LD_SavePayrequest.
         /// The two paths use different method names for the same operation.
         /// </summary>
-        public System.Threading.Tasks.Task LD_SavePayrequestAsync(string lcuploadFileName, int ProductCode, string tcEntryDoneAt, string OptionCalled, object userState) {
+        public System.Threading.Tasks.Task LD_SavePayrequestAsync(string lcuploadFileName, int ProductCode, string tcEntryDoneAt, string OptionCalled, object userState = null) {
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -164,7 +164,7 @@ namespace FenraTo.ServiceReference1 {
         /// Also routes to bllPaymentRequest locally, here to Payupdate, while the remote side uses
         /// LD_Save_ProcessReq. The file name is the only input.
         /// </summary>
-        public System.Threading.Tasks.Task LD_Save_ProcessReqAsync(string lcuploadFileName, object userState) {
+        public System.Threading.Tasks.Task LD_Save_ProcessReqAsync(string lcuploadFileName, object userState = null) {
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -196,7 +196,7 @@ namespace FenraTo.ServiceReference1 {
         /// tnPoaseperatefile. Both branches must list the arguments in exactly the same order,
         /// because adjacent ints swap silently.
         /// </summary>
-        public System.Threading.Tasks.Task LD_PositionFileExportAsync(string tcDataString, string tcUserid, string tcUserpass, string tcDataCriteria, string tcFirmFilter, System.DateTime tdPOAdate, string tcStockfile, string tcPOAFile, string tcFilePath, string tcFirmnumber, string tcFinancialYear, string tcExportdatafor, int tnPoaSeperateFile, int tnTodelben, int tnPoaseperatefile, int tnIgnoresales, int tnVarmargin, double tnCreditforsalehaircut, string tcVersioncontrol, int tnBranchsort, int tnEntirestock, string tcStockOutputFilename, string tcPoaOutputFilename, int tnExternalpoa, int tnDeducttodayqty, int tnStocklogic, int tnCfshaircut, int tnIpaddress, string tcAppType, string p_Error, Model.clsZipFile toGridVal, int tnLoginFirm, int tnSoftwareprovider, int tnActiveclients, int tnNricfs, int tnHasindicator, int tnProductcontrol, string tcBookType, string tcClientFilter, string tcExchangeCode, int tnIgnoreprovider, string tcSelectedFirms, int tnIgnoreFirm, bool tlMarginacrosscompanies, bool tlPoastockacrosscompanies, bool tlIgnoreprodr, int tnNriclearstocks, int tnIgnorePoabenefitflag, int tnPersonalhaircut, int tnIncludemarginstock, int tnIscollateral, int tnProductenabled, int tnCostaverageprice, int tnIgnoreSebimtfmarginstock, int tnIncludeSebimtfmarginstock, int tnSeperateT1stock, int tnStockbifurcation, int tnGlobalaverageprice, int tnPortfolioprice, int tnPoabankseperatefile, double tnPoabankhaircut, int tnClearstocksfornonpoa, int tnAboveage, int tnVaratcfhaircut, int tnPledgeinvocation, System.DateTime tdTransactiondate, int tnIgnoreofferforbuy, System.DateTime tdTranminusdate, int tnPledgenosell, int tnIncludenonpoa, int tnIgnorecusastocks, int tnIgnoreSebimtf, int tnOnlydefaultproduct, int tnIgnorenriclients, double tnSarsforsalehaircut, System.DateTime tdEndTransactiondate, int tnIncludenonpoafreestocks, int tnProductbreakup, int tnGlobalnetaverage, int tnDeliveryAveragePrice, int tnOnlybencusaccount, int Tplus5stockenabled, int tnFastmethod, object userState) {
+        public System.Threading.Tasks.Task LD_PositionFileExportAsync(string tcDataString, string tcUserid, string tcUserpass, string tcDataCriteria, string tcFirmFilter, System.DateTime tdPOAdate, string tcStockfile, string tcPOAFile, string tcFilePath, string tcFirmnumber, string tcFinancialYear, string tcExportdatafor, int tnPoaSeperateFile, int tnTodelben, int tnPoaseperatefile, int tnIgnoresales, int tnVarmargin, double tnCreditforsalehaircut, string tcVersioncontrol, int tnBranchsort, int tnEntirestock, string tcStockOutputFilename, string tcPoaOutputFilename, int tnExternalpoa, int tnDeducttodayqty, int tnStocklogic, int tnCfshaircut, int tnIpaddress, string tcAppType, string p_Error, Model.clsZipFile toGridVal, int tnLoginFirm, int tnSoftwareprovider, int tnActiveclients, int tnNricfs, int tnHasindicator, int tnProductcontrol, string tcBookType, string tcClientFilter, string tcExchangeCode, int tnIgnoreprovider, string tcSelectedFirms, int tnIgnoreFirm, bool tlMarginacrosscompanies, bool tlPoastockacrosscompanies, bool tlIgnoreprodr, int tnNriclearstocks, int tnIgnorePoabenefitflag, int tnPersonalhaircut, int tnIncludemarginstock, int tnIscollateral, int tnProductenabled, int tnCostaverageprice, int tnIgnoreSebimtfmarginstock, int tnIncludeSebimtfmarginstock, int tnSeperateT1stock, int tnStockbifurcation, int tnGlobalaverageprice, int tnPortfolioprice, int tnPoabankseperatefile, double tnPoabankhaircut, int tnClearstocksfornonpoa, int tnAboveage, int tnVaratcfhaircut, int tnPledgeinvocation, System.DateTime tdTransactiondate, int tnIgnoreofferforbuy, System.DateTime tdTranminusdate, int tnPledgenosell, int tnIncludenonpoa, int tnIgnorecusastocks, int tnIgnoreSebimtf, int tnOnlydefaultproduct, int tnIgnorenriclients, double tnSarsforsalehaircut, System.DateTime tdEndTransactiondate, int tnIncludenonpoafreestocks, int tnProductbreakup, int tnGlobalnetaverage, int tnDeliveryAveragePrice, int tnOnlybencusaccount, int Tplus5stockenabled, int tnFastmethod, object userState = null) {
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
                 // A second value is also returned. toGridVal is passed by ref and reassigned by
@@ -235,7 +235,7 @@ namespace FenraTo.ServiceReference1 {
         /// Builds an audit report for a date range and selection criterion. The result is a zip
         /// file model with messages in p_Error.
         /// </summary>
-        public System.Threading.Tasks.Task AuditmenuAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnSelectioncriteria, string tcOperator, string tcFirmnumber, string tcFinancialyear, string tcDatastring, string p_UserName, string p_Password, string p_Error, object userState) {
+        public System.Threading.Tasks.Task AuditmenuAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnSelectioncriteria, string tcOperator, string tcFirmnumber, string tcFinancialyear, string tcDatastring, string p_UserName, string p_Password, string p_Error, object userState = null) {
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -267,7 +267,7 @@ namespace FenraTo.ServiceReference1 {
         /// Database audit report. The parameter order differs from Auditmenu, because credentials
         /// come before the firm and year, so calls cannot be copied across without reordering.
         /// </summary>
-        public System.Threading.Tasks.Task AuditdatabaseAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState) {
+        public System.Threading.Tasks.Task AuditdatabaseAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState = null) {
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -296,7 +296,7 @@ namespace FenraTo.ServiceReference1 {
         /// Branch master audit. tnSelectioncriteria comes after tcDatastring here, unlike in
         /// Auditmenu, so watch the position when editing.
         /// </summary>
-        public System.Threading.Tasks.Task AuditBranchMasterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, string tcDatastring, int tnSelectioncriteria, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState) {
+        public System.Threading.Tasks.Task AuditBranchMasterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, string tcDatastring, int tnSelectioncriteria, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState = null) {
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -325,7 +325,7 @@ namespace FenraTo.ServiceReference1 {
         /// Inactive-client report. tnAcrosssegment comes after the ref p_Error argument, so it is
         /// the last value passed to both implementations.
         /// </summary>
-        public System.Threading.Tasks.Task LD_ClientinactiveAsync(int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntirebranch, string tcBranchcode, string tcSegment, System.DateTime tdTodaydate, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string tcColCaption, string tcOperationType, string tcFilePath, string p_Error, int tnAcrosssegment, object userState) {
+        public System.Threading.Tasks.Task LD_ClientinactiveAsync(int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntirebranch, string tcBranchcode, string tcSegment, System.DateTime tdTodaydate, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string tcColCaption, string tcOperationType, string tcFilePath, string p_Error, int tnAcrosssegment, object userState = null) {
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -356,7 +356,7 @@ namespace FenraTo.ServiceReference1 {
         /// Trading statistics. Here tnAcrosssegment comes before p_Error, the opposite of
         /// LD_Clientinactive, so the two signatures do not line up.
         /// </summary>
-        public System.Threading.Tasks.Task LD_TradingStatisticsAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, string tcBackend, string tcSegment, string tcMainstring, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string tcColCaption, string tcOperationType, string tcFilePath, int tnAcrosssegment, string p_Error, object userState) {
+        public System.Threading.Tasks.Task LD_TradingStatisticsAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, string tcBackend, string tcSegment, string tcMainstring, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string tcColCaption, string tcOperationType, string tcFilePath, int tnAcrosssegment, string p_Error, object userState = null) {
             System.Threading.Tasks.Task task = System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;

@@ -1219,24 +1219,6 @@ namespace FenraTo.SystemSupportProxy {
         }
     }
 
-    /// <summary>
-    /// The class name ends in "EvenArgs" rather than "EventArgs". Callers and the matching
-    /// completed event refer to it by this exact spelling, so renaming it means changing every
-    /// reference to it.
-    /// </summary>
-    public class saveResetSessionCompletedEvenArgs : System.ComponentModel.AsyncCompletedEventArgs {
-        private object[] results;
-
-        public string Result {
-            get {
-                return ((string)(this.results[0]));
-            }
-        }
-
-        public saveResetSessionCompletedEvenArgs(object[] results, System.Exception error, bool cancelled, object userState) : base(error, cancelled, userState) {
-            this.results = results;
-        }
-    }
 
     public class UpdateClientNameWithNetRateCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
         private object[] results;

@@ -6,12 +6,12 @@ namespace FenraTo.SystemSupportProxy {
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced)]
     [System.ServiceModel.ServiceContractAttribute(ConfigurationName="SystemSupportProxy.SystemSupportService")]
-    public interface SystemSupportService {
+    public partial interface SystemSupportService {
 		
     }
     
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    public interface SystemSupportServiceChannel : SystemSupportService, System.ServiceModel.IClientChannel {
+    public partial interface SystemSupportServiceChannel : SystemSupportService, System.ServiceModel.IClientChannel {
     }
     
     [System.Diagnostics.DebuggerStepThroughAttribute()]
@@ -21,7 +21,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region GetClMktRateImport
         public event System.EventHandler<GetClMktRateImportCompletedEventArgs> GetClMktRateImportCompleted;
 
-        public void GetClMktRateImportAsync(string FileName, string lcCalledState, object userState) {
+        public void GetClMktRateImportAsync(string FileName, string lcCalledState, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -50,7 +50,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region getSettlementmaster_RBIRef
         public event System.EventHandler<getSettlementmaster_RBIRefCompletedEventArgs> getSettlementmaster_RBIRefCompleted;
 
-        public void getSettlementmaster_RBIRefAsync(int tnAngleSelection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTranDate, string OptionCalled, object userState) {
+        public void getSettlementmaster_RBIRefAsync(int tnAngleSelection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTranDate, string OptionCalled, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -79,7 +79,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region getSettlementmaster
         public event System.EventHandler<getSettlementmasterCompletedEventArgs> getSettlementmasterCompleted;
 
-        public void getSettlementmasterAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string strRoleName, object userState) {
+        public void getSettlementmasterAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string strRoleName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 System.Collections.Generic.List<Model.SampleFiles> loSampleFiles = new System.Collections.Generic.List<Model.SampleFiles>();
@@ -110,7 +110,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region fn_getclientnetrate
         public event System.EventHandler<fn_getclientnetrateCompletedEventArgs> fn_getclientnetrateCompleted;
 
-        public void fn_getclientnetrateAsync(string icexchcode, string icexchangeoperation, string icbooktypecode, double inproductcode, string icclientcode, string icinternalclientcode, string icscripcode, System.DateTime idtransactiondate, string icbuyselltype, double inmarketrate, double instrikeprice, string icinstrumenttype, double inquantity, object userState) {
+        public void fn_getclientnetrateAsync(string icexchcode, string icexchangeoperation, string icbooktypecode, double inproductcode, string icclientcode, string icinternalclientcode, string icscripcode, System.DateTime idtransactiondate, string icbuyselltype, double inmarketrate, double instrikeprice, string icinstrumenttype, double inquantity, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -138,7 +138,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region GetClAuotTrdUpload
         public event System.EventHandler<GetClAuotTrdUploadCompletedEventArgs> GetClAuotTrdUploadCompleted;
 
-        public void GetClAuotTrdUploadAsync(string FileName, string TrnDate, object userState) {
+        public void GetClAuotTrdUploadAsync(string FileName, string TrnDate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -167,7 +167,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region Tradeupload
         public event System.EventHandler<TradeuploadCompletedEventArgs> TradeuploadCompleted;
 
-        public void TradeuploadAsync(string tcExchangecode, string tcBooktypecode, int tnVallan, string tcTradesxmlfile, string tcOperation, System.DateTime tdTransactiondate, string tcBooktype, string tcMembercode, bool tlClienttoclient, object userState) {
+        public void TradeuploadAsync(string tcExchangecode, string tcBooktypecode, int tnVallan, string tcTradesxmlfile, string tcOperation, System.DateTime tdTransactiondate, string tcBooktype, string tcMembercode, bool tlClienttoclient, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 bool mResult = false;
@@ -195,7 +195,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region getScripName
         public event System.EventHandler<getScripNameCompletedEventArgs> getScripNameCompleted;
 
-        public void getScripNameAsync(string tcScripcode, object userState) {
+        public void getScripNameAsync(string tcScripcode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -223,7 +223,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region ExportWMSReport
         public event System.EventHandler<ExportWMSReportCompletedEventArgs> ExportWMSReportCompleted;
 
-        public void ExportWMSReportAsync(Model.ModSydaliaWmsReport ModWMCReport, object userState) {
+        public void ExportWMSReportAsync(Model.ModSydaliaWmsReport ModWMCReport, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -256,7 +256,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region ExchangeListIntialized
         public event System.EventHandler<ExchangeListIntializedCompletedEventArgs> ExchangeListIntializedCompleted;
 
-        public void ExchangeListIntializedAsync(System.DateTime tdTrandate, object userState) {
+        public void ExchangeListIntializedAsync(System.DateTime tdTrandate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -284,7 +284,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region getGridData
         public event System.EventHandler<getGridDataCompletedEventArgs> getGridDataCompleted;
 
-        public void getGridDataAsync(string Exchange, string Operator, System.DateTime tdTransactiondate, short tnAngleSelection, int tnApplyreversemargin, object userState) {
+        public void getGridDataAsync(string Exchange, string Operator, System.DateTime tdTransactiondate, short tnAngleSelection, int tnApplyreversemargin, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -313,7 +313,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region SavepcMargin
         public event System.EventHandler<SavepcMarginCompletedEventArgs> SavepcMarginCompleted;
 
-        public void SavepcMarginAsync(System.Collections.Generic.List<Model.ModImportPcMargin> Exchlist, string tcFileName, System.DateTime tdTrandate, object userState) {
+        public void SavepcMarginAsync(System.Collections.Generic.List<Model.ModImportPcMargin> Exchlist, string tcFileName, System.DateTime tdTrandate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 bool mResult = false;
@@ -339,11 +339,10 @@ namespace FenraTo.SystemSupportProxy {
             });
 		}
         #endregion
-		
 		#region getExchangefilename
-        public event System.EventHandler<getExchangefilenameCompletedEvenArgs> getExchangefilenameCompleted;
 
-        public void getExchangefilenameAsync(System.Collections.Generic.List<Model.getExchangemaster> lolist, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, object userState) {
+
+        public void getExchangefilenameAsync(System.Collections.Generic.List<Model.getExchangemaster> lolist, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -367,11 +366,10 @@ namespace FenraTo.SystemSupportProxy {
             });
 		}
         #endregion
-
 		#region SaveIntCalc
-        public event System.EventHandler<SaveIntCalcCompletedEvenArgs> SaveIntCalcCompleted;
 
-        public void SaveIntCalcAsync(Model.ModBreakupParamSC _Param, object userState) {
+
+        public void SaveIntCalcAsync(Model.ModBreakupParamSC _Param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -399,7 +397,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region Margin
         public event System.EventHandler<MarginCompletedEventArgs> MarginCompleted;
 
-        public void MarginAsync(string tdTransactiondate, int tnEntireclients, System.Collections.Generic.List<Model.getExchangemaster> loExchGrd, object userState) {
+        public void MarginAsync(string tdTransactiondate, int tnEntireclients, System.Collections.Generic.List<Model.getExchangemaster> loExchGrd, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -431,7 +429,7 @@ namespace FenraTo.SystemSupportProxy {
 		#region globalmarginsave
         public event System.EventHandler<globalmarginsaveCompletedEventArgs> globalmarginsaveCompleted;
 
-        public void globalmarginsaveAsync(System.DateTime tdTransactiondate, string tcXmlmarginfile, string tcMarginbreakupXmlfile, object userState) {
+        public void globalmarginsaveAsync(System.DateTime tdTransactiondate, string tcXmlmarginfile, string tcMarginbreakupXmlfile, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 System.Exception _Exception = null;
                 bool mResult = false;

@@ -1,7 +1,7 @@
 namespace FenraTo.SystemSupportProxy {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     [System.ServiceModel.ServiceContractAttribute(Namespace="", ConfigurationName="SystemSupportProxy.SystemSupportService")]
-    public interface SystemSupportService {
+    public partial interface SystemSupportService {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:SystemSupportService/updateMasterlabel", ReplyAction="urn:SystemSupportService/updateMasterlabelResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:SystemSupportService/updateMasterlabelStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]

@@ -6,7 +6,7 @@ namespace FenraTo.SystemSupportProxy {
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase<SystemSupportService>, SystemSupportService {
         
-        public void getGroupDetailsAsync(object userState) {
+        public void getGroupDetailsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -33,7 +33,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void getMenuRoleDetailsAsync(string tcGroupID, object userState) {
+        public void getMenuRoleDetailsAsync(string tcGroupID, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -58,7 +58,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void UpdateInsertGroupAsync(string GroupMenuRole, string lcGroupID, string lcGroupName, string lcProfile, string lcSoftwareType, string UserAction, object userState) {
+        public void UpdateInsertGroupAsync(string GroupMenuRole, string lcGroupID, string lcGroupName, string lcProfile, string lcSoftwareType, string UserAction, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 string mResult = null;
@@ -83,7 +83,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void getUserGroupRoleDetailsAsync(object userState) {
+        public void getUserGroupRoleDetailsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -111,7 +111,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void UserDetailsUpdateAsync(string lcUserID, string lcUserName, string lcDepartment, string lcPassExpired, string lcPassword, string lcGroupID, string lcLock, string lcBranch, string lcPSID, string lcEmailID, string lcLoginStatus, string lcUserIDStatus, string ldFromDate, string ldToDate, string lcProfileName, string UserAction, string lcFirm, double lnMobile, string lcDormant,string ldDormantdate, object userState) {
+        public void UserDetailsUpdateAsync(string lcUserID, string lcUserName, string lcDepartment, string lcPassExpired, string lcPassword, string lcGroupID, string lcLock, string lcBranch, string lcPSID, string lcEmailID, string lcLoginStatus, string lcUserIDStatus, string ldFromDate, string ldToDate, string lcProfileName, string UserAction, string lcFirm, double lnMobile, string lcDormant,string ldDormantdate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 string mResult = null;
@@ -141,7 +141,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void getUserAprrovDetailsAsync(object userState) {
+        public void getUserAprrovDetailsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -166,7 +166,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void UpdateUserApprovalAsync(string UserlvlAppro, string tcOptionName, object userState) {
+        public void UpdateUserApprovalAsync(string UserlvlAppro, string tcOptionName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 string mResult = null;
@@ -191,7 +191,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void getGroupApprovDetailsAsync(object userState) {
+        public void getGroupApprovDetailsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -241,7 +241,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void GetfirmDetAsync(object userState) {
+        public void GetfirmDetAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -266,7 +266,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void GetBranchAsync(object userState) {
+        public void GetBranchAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -291,7 +291,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void GetExchforUCCAsync(object userState) {
+        public void GetExchforUCCAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -318,7 +318,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void UpdateUccresponceAsync(string tcFirmnumber, string tcExchOperation, string tcResponcefile, bool tlKraucc, object userState) {
+        public void UpdateUccresponceAsync(string tcFirmnumber, string tcExchOperation, string tcResponcefile, bool tlKraucc, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 string mResult = null;
@@ -342,7 +342,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void getUccClientAsync(string tcExchcode, int tnCompulsoryBank, int tnOnlyUnexportedClients, int tnIgnoreInActiveclient, int tnExportOnlyPan, int tnEntireclient, string tcStartClient, string tcEndclient, int tnentirebranch, string tcStartBranch, string tcOpeningDatecriteria, bool tlEntiredate, bool tlModifiedDate, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcfirmnumber, string tcExchOperation, bool tlCashsegment, bool tlKraucc, int tnBulkemailmobile, int tnCommodityItemsTradingstatus, int tnBulkIncome, int tnAccountclosure, object userState) {
+        public void getUccClientAsync(string tcExchcode, int tnCompulsoryBank, int tnOnlyUnexportedClients, int tnIgnoreInActiveclient, int tnExportOnlyPan, int tnEntireclient, string tcStartClient, string tcEndclient, int tnentirebranch, string tcStartBranch, string tcOpeningDatecriteria, bool tlEntiredate, bool tlModifiedDate, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcfirmnumber, string tcExchOperation, bool tlCashsegment, bool tlKraucc, int tnBulkemailmobile, int tnCommodityItemsTradingstatus, int tnBulkIncome, int tnAccountclosure, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -367,7 +367,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void ExcecuteprocAsync(string tcXmlfile, int tnSelectiveclient, int tnOnlyUnexported, int tnOnlyPAN, int tnEntireBranch, string tcBranchcode, string tcStartClient, string tcEndClient, int tnBatchnumber, int tnIgnoreInactivecl, int tnCompulsorybank, int tnBulkModification, int tnClearExportedcl, int tncashorderivative, int tnonlyModified, int tnBankBranch, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnBulkEmailmobilemodification, int tnUIDUpdation, int tnCommodityItemsTradingstatus, bool tbAPIlink, System.Collections.Generic.List<Model.tblld> _mlist, int tnBulkIncome, int tnAccountclosure, int tnBseCustodian, object userState) {
+        public void ExcecuteprocAsync(string tcXmlfile, int tnSelectiveclient, int tnOnlyUnexported, int tnOnlyPAN, int tnEntireBranch, string tcBranchcode, string tcStartClient, string tcEndClient, int tnBatchnumber, int tnIgnoreInactivecl, int tnCompulsorybank, int tnBulkModification, int tnClearExportedcl, int tncashorderivative, int tnonlyModified, int tnBankBranch, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnBulkEmailmobilemodification, int tnUIDUpdation, int tnCommodityItemsTradingstatus, bool tbAPIlink, System.Collections.Generic.List<Model.tblld> _mlist, int tnBulkIncome, int tnAccountclosure, int tnBseCustodian, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 System.Collections.Generic.List<Model.clsZipFile> mResult = null;
@@ -392,7 +392,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void getProfileDetailsAsync(string Appru, object userState) {
+        public void getProfileDetailsAsync(string Appru, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -421,7 +421,7 @@ namespace FenraTo.SystemSupportProxy {
             });
         }
         
-        public void ProfileDetailsUpdateAsync(string lcprofileid, string lcfaillogattempt, string lcpwdlifetime, string lcpwdreusetime, string lcpwdreusemax, string lcpwdlocktime, string lcpwdgracetime, string lcapproved, int lnminpswlength, string lcconcurrentsession, string UserAction, object userState) {
+        public void ProfileDetailsUpdateAsync(string lcprofileid, string lcfaillogattempt, string lcpwdlifetime, string lcpwdreusetime, string lcpwdreusemax, string lcpwdlocktime, string lcpwdgracetime, string lcapproved, int lnminpswlength, string lcconcurrentsession, string UserAction, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Exception _Exception = null;
                 string mResult = null;

@@ -2,15 +2,6 @@ namespace FenraTo.SystemSupportProxy {
 
 
     public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase<FenraTo.SystemSupportProxy.SystemSupportService>, FenraTo.SystemSupportProxy.SystemSupportService {
-        /// <summary>
-        /// In two-tier mode the business layer runs in this process under CurrentUserObj, and its
-        /// error message out-parameter is discarded. Otherwise a fresh service client from
-        /// ServiceFactory makes the remote call. Callers see the same return type either way.
-        /// </summary>
-        public Model.clsZipFile ImportExchange(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName) {
-            if (TwoTier) return new global::BLL.bllImportExchange(CurrentUserObj).ImportExchange(lstExch, OptionName, out string stErrorMsg);
-            else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); return client.ImportExchange(lstExch, OptionName); };
-        }
 
         /// <summary>
         /// Forwards a completion raised through a SendOrPostCallback. The state must be an
@@ -29,7 +20,7 @@ namespace FenraTo.SystemSupportProxy {
         /// import itself runs on the UI thread. The UI stays blocked for the length of the call;
         /// the call does not run in the background.
         /// </summary>
-        public void ImportExchangeAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName, object userState) {
+        public void ImportExchangeAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName, object userState = null) {
             // Application.Current must be non-null when this runs, so this overload only works
             // inside a running WPF application.
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -54,23 +45,6 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// The list is filled in a local and copied to the out parameter at the end, so _clientList
-        /// is assigned on every normal return from either branch.
-        /// </summary>
-        public Model.clsZipFile getCloseOutTranDate(out System.Collections.Generic.List<Model.ModSettleExchMast> _clientList, System.DateTime tdTransactiondate, string OptionName) {
-            System.Collections.Generic.List<Model.ModSettleExchMast> _clientListLocal = new System.Collections.Generic.List<Model.ModSettleExchMast>();
-            Model.clsZipFile retVal;
-            // The local business layer takes the list as its last out argument, while the service
-            // contract takes it first. The order differs between the two branches.
-            if (TwoTier) retVal = new BLL.bllImportExchange(CurrentUserObj).getCloseOutTranDate(tdTransactiondate, OptionName, out _clientListLocal);
-            else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); retVal = client.getCloseOutTranDate(out _clientListLocal, tdTransactiondate, OptionName); };
-            // If either branch throws, this line never runs and the caller's out variable is left
-            // unassigned by the exception path.
-            _clientList = _clientListLocal;
-            return retVal;
-        }
-
-        /// <summary>
         /// The Results array for this event holds two items in order: the zip result, then the
         /// client list. The event args class relies on that order.
         /// </summary>
@@ -85,7 +59,7 @@ namespace FenraTo.SystemSupportProxy {
         /// This follows the same dispatcher pattern as ImportExchangeAsync: the work runs on the UI
         /// thread and completion is raised in a later dispatcher item.
         /// </summary>
-        public void getCloseOutTranDateAsync(System.DateTime tdTransactiondate, string OptionName, object userState) {
+        public void getCloseOutTranDateAsync(System.DateTime tdTransactiondate, string OptionName, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -113,20 +87,10 @@ namespace FenraTo.SystemSupportProxy {
         private System.Threading.SendOrPostCallback OngetCloseOutTranDateCompletedDelegate;
 
         /// <summary>
-        /// Returns a list of zip files, one element type per result, where most calls here return a
-        /// single clsZipFile. In two-tier mode the remote client is never created.
-        /// </summary>
-        public System.Collections.Generic.List<Model.clsZipFile> focloseout(System.Collections.Generic.List<Model.ExchSpanMarginSC> _listFoclose, System.DateTime Dtransaction) {
-            if (TwoTier) return new BLL.bllImportExchange(CurrentUserObj).focloseout(_listFoclose, Dtransaction);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.focloseout(_listFoclose, Dtransaction);
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern: the close-out runs on the UI thread, and any
         /// exception goes to focloseoutCompleted as Error.
         /// </summary>
-        public void focloseoutAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> _listFoclose, System.DateTime Dtransaction, object userState) {
+        public void focloseoutAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> _listFoclose, System.DateTime Dtransaction, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 System.Collections.Generic.List<Model.clsZipFile> mResult = null;
@@ -154,20 +118,10 @@ namespace FenraTo.SystemSupportProxy {
         private System.Threading.SendOrPostCallback OnfocloseoutCompletedDelegate;
 
         /// <summary>
-        /// The parameter object is passed as-is to either the local transmission logic or the
-        /// service.
-        /// </summary>
-        public Model.clsZipFile GetMasterFileTransmissionUpdate(Model.MasterFileTransmissionPara vMasterFileTransmissionPara) {
-            if (TwoTier) return new BLL.bllMasterFileTransmission(CurrentUserObj).GetMasterFileTransmissionUpdate(vMasterFileTransmissionPara);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.GetMasterFileTransmissionUpdate(vMasterFileTransmissionPara);
-        }
-
-        /// <summary>
         /// This runs on the UI thread through the dispatcher. On failure the result is null and the
         /// exception is reported in the event.
         /// </summary>
-        public void GetMasterFileTransmissionUpdateAsync(Model.MasterFileTransmissionPara vMasterFileTransmissionPara, object userState) {
+        public void GetMasterFileTransmissionUpdateAsync(Model.MasterFileTransmissionPara vMasterFileTransmissionPara, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -191,20 +145,10 @@ namespace FenraTo.SystemSupportProxy {
         private System.Threading.SendOrPostCallback OnGetMasterFileTransmissionUpdateCompletedDelegate;
 
         /// <summary>
-        /// Takes no arguments because the local path scopes its lookup through CurrentUserObj. The
-        /// remote path sends no user identity in the call itself.
-        /// </summary>
-        public Model.clsZipFile GetOperatorWiseProfileSettings() {
-            if (TwoTier) return new BLL.bllOperaoterwiseProfileSetting(CurrentUserObj).getOperatorWiseProfileSetting();
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.GetOperatorWiseProfileSettings();
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern; completion is always raised in a separate
         /// dispatcher item after the fetch.
         /// </summary>
-        public void GetOperatorWiseProfileSettingsAsync(object userState) {
+        public void GetOperatorWiseProfileSettingsAsync(object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -219,20 +163,10 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// Returns the string produced by the save. Its meaning is defined by the business layer or
-        /// the service, not by this client.
-        /// </summary>
-        public string SaveOperatorWiseProfileSetting(Model.ModOperatorWiseProfileSetting param) {
-            if (TwoTier) return new BLL.bllOperaoterwiseProfileSetting(CurrentUserObj).SaveOperatorWiseProfileSetting(param);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.SaveOperatorWiseProfileSetting(param);
-        }
-
-        /// <summary>
         /// When the save throws, the handler receives a null string together with Error. Handlers
         /// should check Error before reading the result.
         /// </summary>
-        public void SaveOperatorWiseProfileSettingAsync(Model.ModOperatorWiseProfileSetting param, object userState) {
+        public void SaveOperatorWiseProfileSettingAsync(Model.ModOperatorWiseProfileSetting param, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -256,18 +190,9 @@ namespace FenraTo.SystemSupportProxy {
         private System.Threading.SendOrPostCallback OnGetOperatorWiseProfileSettingsCompletedDelegate;
 
         /// <summary>
-        /// tcMainstring is forwarded unparsed to both branches.
-        /// </summary>
-        public Model.clsZipFile getProCliDtls(string tcMainstring) {
-            if (TwoTier) return new global::BLL.bllOperaoterwiseProfileSetting(CurrentUserObj).getProCliDtls(tcMainstring);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.getProCliDtls(tcMainstring);
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern; the result is the single zip file in Results[0].
         /// </summary>
-        public void getProCliDtlsAsync(string tcMainstring, object userState) {
+        public void getProCliDtlsAsync(string tcMainstring, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -295,7 +220,7 @@ namespace FenraTo.SystemSupportProxy {
         /// The date range and option go unchanged to either branch. No ordering of startdate and
         /// enddate is checked here.
         /// </summary>
-        public void ServiceGetdatLandevexAsync(System.DateTime startdate, System.DateTime enddate, string option, object userState) {
+        public void ServiceGetdatLandevexAsync(System.DateTime startdate, System.DateTime enddate, string option, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -319,19 +244,9 @@ namespace FenraTo.SystemSupportProxy {
         private System.Threading.SendOrPostCallback OngetProCliDtlsCompletedDelegate;
 
         /// <summary>
-        /// The local method name ends in "Details" while the service operation ends in "Detail".
-        /// Renaming either one breaks only its own branch.
-        /// </summary>
-        public Model.clsZipFile getExchangeBooktypeDetail() {
-            if (TwoTier) return new global::BLL.bllMutualTradesUpload(CurrentUserObj).getExchangeBooktypeDetails();
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.getExchangeBooktypeDetail();
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern, and the result is null on failure.
         /// </summary>
-        public void getExchangeBooktypeDetailAsync(object userState) {
+        public void getExchangeBooktypeDetailAsync(object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -346,20 +261,10 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// Seven arguments are passed positionally in the same order to both branches. Reordering
-        /// the parameters requires changing both calls and the service contract together.
-        /// </summary>
-        public Model.clsZipFile getMutualTrades(string tcFirmnumber, System.Collections.Generic.List<Model.getSettlementMaster> _objSelectionDetail, System.DateTime ldTransactiondate, string tcImportFile, string tcRedmptionFile, int lnProvisiontrade, int lnallotmenttrade) {
-            if (TwoTier) return new global::BLL.bllMutualTradesUpload(CurrentUserObj).getMutualTrades(tcFirmnumber, _objSelectionDetail, ldTransactiondate, tcImportFile, tcRedmptionFile, lnProvisiontrade, lnallotmenttrade);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.getMutualTrades(tcFirmnumber, _objSelectionDetail, ldTransactiondate, tcImportFile, tcRedmptionFile, lnProvisiontrade, lnallotmenttrade);
-        }
-
-        /// <summary>
         /// This runs on the UI thread through the dispatcher; the exception from either branch is
         /// delivered as Error.
         /// </summary>
-        public void getMutualTradesAsync(string tcFirmnumber, System.Collections.Generic.List<Model.getSettlementMaster> _objSelectionDetail, System.DateTime ldTransactiondate, string tcImportFile, string tcRedmptionFile, int lnProvisiontrade, int lnallotmenttrade, object userState) {
+        public void getMutualTradesAsync(string tcFirmnumber, System.Collections.Generic.List<Model.getSettlementMaster> _objSelectionDetail, System.DateTime ldTransactiondate, string tcImportFile, string tcRedmptionFile, int lnProvisiontrade, int lnallotmenttrade, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -374,20 +279,9 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// The byte array is passed by reference to the local logic in two-tier mode, but
-        /// serialized for the remote call. Changes the local path makes to the array can therefore
-        /// be seen by the caller.
-        /// </summary>
-        public Model.clsZipFile getRecReqMIS(byte[] _RecMIS) {
-            if (TwoTier) return new global::BLL.BLLPaymentImport(CurrentUserObj).getRecReqMIS(_RecMIS);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.getRecReqMIS(_RecMIS);
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern, with completion queued after the work item.
         /// </summary>
-        public void getRecReqMISAsync(byte[] _RecMIS, object userState) {
+        public void getRecReqMISAsync(byte[] _RecMIS, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -402,19 +296,10 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// In two-tier mode the error message out-parameter is dropped, as in ImportExchange. Only
-        /// the returned zip result reaches the caller.
-        /// </summary>
-        public Model.clsZipFile ImportIlliquid(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName, System.DateTime dtTransaction) {
-            if (TwoTier) return new BLL.bllImportExchange(CurrentUserObj).ImportIlliquid(lstExch, OptionName, dtTransaction, out string stErrorMsg);
-            else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); return client.ImportIlliquid(lstExch, OptionName, dtTransaction); };
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern; stErrorMsg from the local call is not passed to the
         /// event.
         /// </summary>
-        public void ImportIlliquidAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName, System.DateTime dtTransaction, object userState) {
+        public void ImportIlliquidAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName, System.DateTime dtTransaction, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -429,19 +314,9 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// The argument order here (date first) differs from the other import calls, which put the
-        /// list first.
-        /// </summary>
-        public Model.clsZipFile ImportBenTransction(System.DateTime tdTransDate, System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch) {
-            if (TwoTier) return new BLL.bllImportExchange(CurrentUserObj).ImportBenTransction(tdTransDate, lstExch);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.ImportBenTransction(tdTransDate, lstExch);
-        }
-
-        /// <summary>
         /// This runs on the UI thread; the result is null if the import throws.
         /// </summary>
-        public void ImportBenTransctionAsync(System.DateTime tdTransDate, System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, object userState) {
+        public void ImportBenTransctionAsync(System.DateTime tdTransDate, System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -456,18 +331,9 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// The local method is GetExchangeDetails, while the service operation is GetExchDet.
-        /// </summary>
-        public Model.clsZipFile GetExchDet(string OptionName) {
-            if (TwoTier) return new global::BLL.bllImportExchange(CurrentUserObj).GetExchangeDetails(OptionName);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.GetExchDet(OptionName);
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern.
         /// </summary>
-        public void GetExchDetAsync(string OptionName, object userState) {
+        public void GetExchDetAsync(string OptionName, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -482,18 +348,10 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// The local error message out-parameter is discarded in two-tier mode.
-        /// </summary>
-        public Model.clsZipFile ImportNavDetails(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName) {
-            if (TwoTier) return new BLL.bllImportExchange(CurrentUserObj).ImportNavDetails(lstExch, OptionName, out string stErrorMsg);
-            else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); return client.ImportNavDetails(lstExch, OptionName); };
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern; the error message from the local call is not
         /// reported.
         /// </summary>
-        public void ImportNavDetailsAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName, object userState) {
+        public void ImportNavDetailsAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -508,18 +366,9 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// The list, date and option name are forwarded in the same order to both branches.
-        /// </summary>
-        public Model.clsZipFile ImportExposureMargin(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, System.DateTime tdTransactiondate, string OptionName) {
-            if (TwoTier) return new BLL.bllImportExchange(CurrentUserObj).ImportExposureMargin(lstExch, tdTransactiondate, OptionName);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.ImportExposureMargin(lstExch, tdTransactiondate, OptionName);
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern, with completion in a later dispatcher item.
         /// </summary>
-        public void ImportExposureMarginAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, System.DateTime tdTransactiondate, string OptionName, object userState) {
+        public void ImportExposureMarginAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, System.DateTime tdTransactiondate, string OptionName, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -534,19 +383,9 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// Ten positional arguments go to both branches in the same order. Any change must be made
-        /// to both calls and to the service contract.
-        /// </summary>
-        public string prodCodeUpdate(string lcExch, string lcGroupCode, string lcVallan, string lcOperation, string lcNewFile, int lnFileType, string OptionName, string lcmainfilename, string lcGroupName, System.DateTime tdTranDate) {
-            if (TwoTier) return new BLL.bllImportExchange(CurrentUserObj).prodCodeUpdate(lcExch, lcGroupCode, lcVallan, lcOperation, lcNewFile, lnFileType, OptionName, lcmainfilename, lcGroupName, tdTranDate);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.prodCodeUpdate(lcExch, lcGroupCode, lcVallan, lcOperation, lcNewFile, lnFileType, OptionName, lcmainfilename, lcGroupName, tdTranDate);
-        }
-
-        /// <summary>
         /// This runs on the UI thread; a null string together with Error signals failure.
         /// </summary>
-        public void prodCodeUpdateAsync(string lcExch, string lcGroupCode, string lcVallan, string lcOperation, string lcNewFile, int lnFileType, string OptionName, string lcmainfilename, string lcGroupName, System.DateTime tdTranDate, object userState) {
+        public void prodCodeUpdateAsync(string lcExch, string lcGroupCode, string lcVallan, string lcOperation, string lcNewFile, int lnFileType, string OptionName, string lcmainfilename, string lcGroupName, System.DateTime tdTranDate, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -561,19 +400,9 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// PrevSett is passed as a double and the remaining codes as ints, unchanged to either
-        /// branch.
-        /// </summary>
-        public string BFTrans(string Exch, string GroupCode, int Vallan, double PrevSett, int nMethodType, int UseIntCode) {
-            if (TwoTier) return new global::BLL.bllImportExchange(CurrentUserObj).BFTrans(Exch, GroupCode, Vallan, PrevSett, nMethodType, UseIntCode);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.BFTrans(Exch, GroupCode, Vallan, PrevSett, nMethodType, UseIntCode);
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern.
         /// </summary>
-        public void BFTransAsync(string Exch, string GroupCode, int Vallan, double PrevSett, int nMethodType, int UseIntCode, object userState) {
+        public void BFTransAsync(string Exch, string GroupCode, int Vallan, double PrevSett, int nMethodType, int UseIntCode, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -588,19 +417,9 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// The returned balance is a string produced by the business layer or the service; no
-        /// parsing happens here.
-        /// </summary>
-        public string getDematBal(string Exch, string grCode, System.DateTime startDate, int UseIntCode) {
-            if (TwoTier) return new BLL.BLLDematBal(CurrentUserObj).getDematBal(Exch, grCode, startDate, UseIntCode);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.getDematBal(Exch, grCode, startDate, UseIntCode);
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern; the result is null on failure.
         /// </summary>
-        public void getDematBalAsync(string Exch, string grCode, System.DateTime startDate, int UseIntCode, object userState) {
+        public void getDematBalAsync(string Exch, string grCode, System.DateTime startDate, int UseIntCode, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -615,18 +434,9 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// AccCode, startDate and UseIntCode are forwarded unchanged.
-        /// </summary>
-        public string getFinBal(string AccCode, System.DateTime startDate, int UseIntCode) {
-            if (TwoTier) return new BLL.BLLFinBalances(CurrentUserObj).getFinBal(AccCode, startDate, UseIntCode);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.getFinBal(AccCode, startDate, UseIntCode);
-        }
-
-        /// <summary>
         /// This follows the dispatcher pattern, and completion is always raised afterwards.
         /// </summary>
-        public void getFinBalAsync(string AccCode, System.DateTime startDate, int UseIntCode, object userState) {
+        public void getFinBalAsync(string AccCode, System.DateTime startDate, int UseIntCode, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -641,18 +451,9 @@ namespace FenraTo.SystemSupportProxy {
         }
 
         /// <summary>
-        /// VoucherSer is forwarded as the only filter in both branches.
-        /// </summary>
-        public string UnRecoEntries(string VoucherSer) {
-            if (TwoTier) return new BLL.BLLUnRecoEntries(CurrentUserObj).UnRecoEntries(VoucherSer);
-            SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
-            return client.UnRecoEntries(VoucherSer);
-        }
-
-        /// <summary>
         /// This runs on the UI thread through the dispatcher; the exception is delivered as Error.
         /// </summary>
-        public void UnRecoEntriesAsync(string VoucherSer, object userState) {
+        public void UnRecoEntriesAsync(string VoucherSer, object userState = null) {
             System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
                 System.Exception _Exception = null;
                 string mResult = null;

@@ -16,7 +16,7 @@ namespace FenraTo.SystemSupportProxy
          /// The caller never sees an exception thrown from here. Failures arrive only through the
          /// Error of the event args.
          /// </summary>
-         public void getClientFiltereddetailsAsync(string lcBranchfilter, string lcFamilyfilter, string lcClientfilter, List<SendEmailClientDetails> listClients, object userState)
+         public void getClientFiltereddetailsAsync(string lcBranchfilter, string lcFamilyfilter, string lcClientfilter, List<SendEmailClientDetails> listClients, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -61,7 +61,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void ServerfileuploadAsync(string tcSourcefile, string tcFilename,modSendEmail param, object userState)
+        public void ServerfileuploadAsync(string tcSourcefile, string tcFilename,modSendEmail param, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -94,7 +94,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void getInternetTradingvolumeAsync(int tnEntiredates, DateTime tdStartdate, DateTime tdEnddate, string tcExchangefilter, int tnStrikepriceplusprem,string tcClientCode, object userState)
+        public void getInternetTradingvolumeAsync(int tnEntiredates, DateTime tdStartdate, DateTime tdEnddate, string tcExchangefilter, int tnStrikepriceplusprem,string tcClientCode, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -126,7 +126,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void getDosInternetTradingvolumeAsync(int tnEntiredates, DateTime tdStartdate, DateTime tdEnddate, string tcExchangefilter, int tnFileType, int tncopies, string tcfilename, int tnStrikepriceplusprem, object userState)
+        public void getDosInternetTradingvolumeAsync(int tnEntiredates, DateTime tdStartdate, DateTime tdEnddate, string tcExchangefilter, int tnFileType, int tncopies, string tcfilename, int tnStrikepriceplusprem, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -164,7 +164,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void CALTATRAContractSCAsync(List<ExchSpanMarginSC> lstCALTATRAContract, object userState)
+        public void CALTATRAContractSCAsync(List<ExchSpanMarginSC> lstCALTATRAContract, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -195,7 +195,7 @@ namespace FenraTo.SystemSupportProxy
                 }));
             });
         }
-        public void FileImpExpstatAsync(int tnTrandatechk, DateTime tdStartdate, DateTime tdEnddate, object userState)
+        public void FileImpExpstatAsync(int tnTrandatechk, DateTime tdStartdate, DateTime tdEnddate, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -228,7 +228,7 @@ namespace FenraTo.SystemSupportProxy
         }
 
 
-        public void ExportNotionalDematAsync(modDirectPayoutparam param, object userState)
+        public void ExportNotionalDematAsync(modDirectPayoutparam param, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -260,7 +260,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void CtclExportAsync(string tcExchange, string tcOperation, int tnchkSuccessflag, object userState)
+        public void CtclExportAsync(string tcExchange, string tcOperation, int tnchkSuccessflag, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -290,7 +290,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void GetCreateNewFinancialYearAsync(object userState)
+        public void GetCreateNewFinancialYearAsync(object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -322,7 +322,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void GetTestConnectionAsync(string vUserName, string vPassword, string vServiceName, object userState)
+        public void GetTestConnectionAsync(string vUserName, string vPassword, string vServiceName, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -357,7 +357,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void SetNewFinancialYearAsync(List<Model.SystemSupport.modCreateNewFinancialYear> vFile, object userState)
+        public void SetNewFinancialYearAsync(List<Model.SystemSupport.modCreateNewFinancialYear> vFile, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -389,7 +389,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void SetSystemConfigurationAsync(Model.SystemSupport.modSystemConfigure vSystemConfigure, object userState)
+        public void SetSystemConfigurationAsync(Model.SystemSupport.modSystemConfigure vSystemConfigure, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -422,7 +422,7 @@ namespace FenraTo.SystemSupportProxy
         }
 
 
-        public void getSebiMTFDetailsAsync(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSecExchangecode, string tcSecBooktypecode, int tnSecSettlement, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecBuyExchangecode, string tcSecBuyBooktypecode, int tnSecBuySettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement, object userState)
+        public void getSebiMTFDetailsAsync(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSecExchangecode, string tcSecBooktypecode, int tnSecSettlement, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecBuyExchangecode, string tcSecBuyBooktypecode, int tnSecBuySettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -455,7 +455,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void ExportSebiMTFDetailsAsync(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcOperation, string tcXmlFilename, double tnTotalfundsrequired, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecOperation, string tcBuySecExchangecode, string tcBuySecBooktypecode, int tnBuySecSettlement, DateTime tdMarketdate, int tnApplyelmrate, int tnNewformat, DateTime tdFinancedate, DateTime tdFinanceplusdate, int tnIncluderepledgestocks, int tnActualLedgermethod, string tcSqExchangecode, string tcSqBooktypecode, int tnSqSettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, int tnUseAgreementnumber, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement, object userState)
+        public void ExportSebiMTFDetailsAsync(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcOperation, string tcXmlFilename, double tnTotalfundsrequired, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecOperation, string tcBuySecExchangecode, string tcBuySecBooktypecode, int tnBuySecSettlement, DateTime tdMarketdate, int tnApplyelmrate, int tnNewformat, DateTime tdFinancedate, DateTime tdFinanceplusdate, int tnIncluderepledgestocks, int tnActualLedgermethod, string tcSqExchangecode, string tcSqBooktypecode, int tnSqSettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, int tnUseAgreementnumber, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -492,7 +492,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void getProductMasterAsync(object userState)
+        public void getProductMasterAsync(object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -524,7 +524,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void getOperatorWiseSecurityAsync(string Coperator, string OptionType, object userState)
+        public void getOperatorWiseSecurityAsync(string Coperator, string OptionType, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -556,7 +556,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void getOperatorWiseDetailsAsync(string OptionType, object userState)
+        public void getOperatorWiseDetailsAsync(string OptionType, object userState = null)
         {
             ExecuteOnThread(() =>
             {
@@ -588,7 +588,7 @@ namespace FenraTo.SystemSupportProxy
             });
         }
 
-        public void SaveOperatorWiseDetailAsync(string tcFilename, string OptionType, object userState)
+        public void SaveOperatorWiseDetailAsync(string tcFilename, string OptionType, object userState = null)
         {
             ExecuteOnThread(() =>
             {

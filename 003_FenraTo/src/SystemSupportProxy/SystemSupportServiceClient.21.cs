@@ -7,7 +7,7 @@ namespace FenraTo.SystemSupportProxy {
         /// later through ImportPoolTransctionCompleted on the UI thread, never as a return value or
         /// a thrown exception.
         /// </summary>
-        public void ImportPoolTransctionAsync(System.DateTime tdTransDate, System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, object userState) {
+        public void ImportPoolTransctionAsync(System.DateTime tdTransDate, System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, object userState = null) {
             // The work is queued on the thread pool so the calling window stays responsive. Every
             // value the lambda uses is captured from the parameters, so the caller should not
             // change lstExch until the completed event fires.
@@ -63,7 +63,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Runs the MTF data request for the given exchange, file and operation in the background.
         /// The result is reported through GetSebiMtfdataCompleted.
         /// </summary>
-        public void GetSebiMtfdataAsync(string tcExchange, string tcfilename, string tcOperation, object userState) {
+        public void GetSebiMtfdataAsync(string tcExchange, string tcfilename, string tcOperation, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -104,7 +104,7 @@ namespace FenraTo.SystemSupportProxy {
         /// pass the arguments in exactly this order. Many adjacent parameters share a type, so a
         /// swap would compile and silently send a value into the wrong slot.
         /// </summary>
-        public void PayoutuploadAsync(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, string tcPayinpayoutsettlementfilter, string tcExCashsettlementfilter, string tcSource, string tcDematdetails, string tcFilename, string tcFileDirectory, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDepository, System.DateTime tdLedgerupto, System.DateTime tdTransactiondate, System.DateTime tdTransactionplus2date, System.DateTime tdBuyindate, string tcPayoutallocation, string tcNodeliverysettlementfilter, int tnNextsalesdeliveryfirst, int tnTilldateholding, System.DateTime tdHoldingupto, int tnGrossPayin, bool DeleteDP89, int tnSettlementtype, string tcIgnorePayinpayoutsettlementfilter, int tnDp57enabled, int tnMultidp, string tcOddlotBooktypecode, int tnOddlotSettlement, int tnAdjustPledgeqty, System.DateTime tdPledgedate, string tcMainFilename, object userState) {
+        public void PayoutuploadAsync(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, string tcPayinpayoutsettlementfilter, string tcExCashsettlementfilter, string tcSource, string tcDematdetails, string tcFilename, string tcFileDirectory, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDepository, System.DateTime tdLedgerupto, System.DateTime tdTransactiondate, System.DateTime tdTransactionplus2date, System.DateTime tdBuyindate, string tcPayoutallocation, string tcNodeliverysettlementfilter, int tnNextsalesdeliveryfirst, int tnTilldateholding, System.DateTime tdHoldingupto, int tnGrossPayin, bool DeleteDP89, int tnSettlementtype, string tcIgnorePayinpayoutsettlementfilter, int tnDp57enabled, int tnMultidp, string tcOddlotBooktypecode, int tnOddlotSettlement, int tnAdjustPledgeqty, System.DateTime tdPledgedate, string tcMainFilename, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -144,7 +144,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Looks up one client's master details in the background. Unlike most calls here, the
         /// result is a ModDematDetails rather than a zip file, so handlers must cast accordingly.
         /// </summary>
-        public void getClientmasterdetailsAsync(string tcExchangecode, string tcClientcode, int tnProductcode, string tcDepository, System.DateTime tdLedgerupto, object userState) {
+        public void getClientmasterdetailsAsync(string tcExchangecode, string tcClientcode, int tnProductcode, string tcDepository, System.DateTime tdLedgerupto, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 Model.ModDematDetails mResult = null;
@@ -179,7 +179,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Fetches the client list for the given filter in the background. The filter string is
         /// passed through unchanged in both modes.
         /// </summary>
-        public void getClientlisttableAsync(string tcMainfilter, object userState) {
+        public void getClientlisttableAsync(string tcMainfilter, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -214,7 +214,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Saves a prepared payout upload in the background. tcPayoutxmlfile carries the data to be
         /// saved. tlDirectupload and tnBlockrecord are forwarded as given.
         /// </summary>
-        public void SavePayoutuploadAsync(string tcSource, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDepository, System.DateTime tdTransactiondate, string tcPayoutxmlfile, int tnHoldalwaysclear, System.DateTime tdPayoutdate, string tcDematdetails, System.DateTime tdDeliveryoutdate, bool tlDirectupload, int tnBlockrecord, object userState) {
+        public void SavePayoutuploadAsync(string tcSource, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDepository, System.DateTime tdTransactiondate, string tcPayoutxmlfile, int tnHoldalwaysclear, System.DateTime tdPayoutdate, string tcDematdetails, System.DateTime tdDeliveryoutdate, bool tlDirectupload, int tnBlockrecord, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -250,7 +250,7 @@ namespace FenraTo.SystemSupportProxy {
         /// from PayoutuploadAsync, so the two cannot share argument-building code without care for
         /// order.
         /// </summary>
-        public void DirectPayoutuploadAsync(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, string tcPayinpayoutsettlementfilter, string tcExCashsettlementfilter, string tcDematdetails, string tcFilename, string tcFileDirectory, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDepository, System.DateTime tdLedgerupto, string tcNodeliverysettlementfilter, string tcExchangeOperation, System.DateTime tdNextSettleDate, int tnSettlementtype, string tcMainFilename, System.DateTime tdTransactiondate, object userState) {
+        public void DirectPayoutuploadAsync(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, string tcPayinpayoutsettlementfilter, string tcExCashsettlementfilter, string tcDematdetails, string tcFilename, string tcFileDirectory, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDepository, System.DateTime tdLedgerupto, string tcNodeliverysettlementfilter, string tcExchangeOperation, System.DateTime tdNextSettleDate, int tnSettlementtype, string tcMainFilename, System.DateTime tdTransactiondate, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -285,7 +285,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Sends tile and theme images keyed by name in the background. The dictionary is captured
         /// by reference, so it must not be modified until the completed event fires.
         /// </summary>
-        public void UpdateTilesThmAsync(System.Collections.Generic.Dictionary<string, byte[]> _Param, object userState) {
+        public void UpdateTilesThmAsync(System.Collections.Generic.Dictionary<string, byte[]> _Param, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -319,7 +319,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Reads the background colour, foreground colour, wallpaper and logo in one call. The
         /// extra values come back through out parameters and are all packed into the event args.
         /// </summary>
-        public void getBackImgColrAsync(object userState) {
+        public void getBackImgColrAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -369,7 +369,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Builds the variable margin data in the background from the scrip master file and the
         /// bhavcopy CSV named here for the given illiquid date.
         /// </summary>
-        public void FrrNowVarmarginAsync(System.DateTime tdIlliquiddate, string tcScripmasterfile, string tcBsebhavcopycsvfile, object userState) {
+        public void FrrNowVarmarginAsync(System.DateTime tdIlliquiddate, string tcScripmasterfile, string tcBsebhavcopycsvfile, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -404,7 +404,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Saves the variable margin data for the transaction date from tcSaveFile in the
         /// background. The string result is whatever the business layer or service returns.
         /// </summary>
-        public void SaveFrrNowVarmarginAsync(System.DateTime tdTransct, string tcSaveFile, object userState) {
+        public void SaveFrrNowVarmarginAsync(System.DateTime tdTransct, string tcSaveFile, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -438,7 +438,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Loads menu details in the background. tilemasterForm is forwarded unchanged so the
         /// business layer can shape the result for that form.
         /// </summary>
-        public void getMenuDetailaAsync(bool tilemasterForm, object userState) {
+        public void getMenuDetailaAsync(bool tilemasterForm, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -471,7 +471,7 @@ namespace FenraTo.SystemSupportProxy {
         /// <summary>
         /// Updates menus and tiles from the XML passed in tcXmlfile, in the background.
         /// </summary>
-        public void UpdateMenusTilesAsync(string tcXmlfile, object userState) {
+        public void UpdateMenusTilesAsync(string tcXmlfile, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -506,7 +506,7 @@ namespace FenraTo.SystemSupportProxy {
         /// configuration file. Otherwise it comes from the service, which reads the setting on its
         /// side. The two modes can therefore return different values.
         /// </summary>
-        public void GetStronPassAsync(object userState) {
+        public void GetStronPassAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -541,7 +541,7 @@ namespace FenraTo.SystemSupportProxy {
         /// <summary>
         /// Loads the reset-session detail in the background.
         /// </summary>
-        public void GetDetailAsync(object userState) {
+        public void GetDetailAsync(object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -575,7 +575,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Resets sessions for the given operator in the background and reports the returned
         /// string.
         /// </summary>
-        public void saveResetSessionAsync(string tcOperator, object userState) {
+        public void saveResetSessionAsync(string tcOperator, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 string mResult = null;
@@ -610,7 +610,7 @@ namespace FenraTo.SystemSupportProxy {
         /// Moves records from the old client code to the new one for the given file, exchange,
         /// operation, book type and date, in the background.
         /// </summary>
-        public void UpdateClientNameWithNetRateAsync(string cFileName, string cOldClientCode, string cNewClientCode, string cExchCode, string cExchangeOperation, string cBooktypeCode, System.DateTime dTransactionDate, object userState) {
+        public void UpdateClientNameWithNetRateAsync(string cFileName, string cOldClientCode, string cNewClientCode, string cExchCode, string cExchangeOperation, string cBooktypeCode, System.DateTime dTransactionDate, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem((object state) => {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;

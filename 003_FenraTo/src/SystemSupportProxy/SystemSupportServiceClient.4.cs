@@ -15,45 +15,6 @@ namespace FenraTo.SystemSupportProxy {
         public event System.EventHandler<FenraTo.SystemSupportProxy.getExchDetailsCompletedEventArgs> getExchDetailsCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.GetClMktRateImportCompletedEventArgs> GetClMktRateImportCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.getSettlementmaster_RBIRefCompletedEventArgs> getSettlementmaster_RBIRefCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.getSettlementmasterCompletedEventArgs> getSettlementmasterCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.fn_getclientnetrateCompletedEventArgs> fn_getclientnetrateCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.GetClAuotTrdUploadCompletedEventArgs> GetClAuotTrdUploadCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.TradeuploadCompletedEventArgs> TradeuploadCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.getScripNameCompletedEventArgs> getScripNameCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.ExportWMSReportCompletedEventArgs> ExportWMSReportCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.ExchangeListIntializedCompletedEventArgs> ExchangeListIntializedCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.getGridDataCompletedEventArgs> getGridDataCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.SavepcMarginCompletedEventArgs> SavepcMarginCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.MarginCompletedEventArgs> MarginCompleted;
-        
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.SystemSupportProxy.globalmarginsaveCompletedEventArgs> globalmarginsaveCompleted;
-        
-        /// <remarks/>
         public event System.EventHandler<FenraTo.SystemSupportProxy.globalposmargincalcCompletedEventArgs> globalposmargincalcCompleted;
         
         /// <remarks/>

@@ -7,24 +7,7 @@ namespace FenraTo.UtilityServiceProxy {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class UtilityServiceClient : System.ServiceModel.ClientBase<UtilityServiceProxy.UtilityService>, UtilityService {
-        public event System.EventHandler<InvclientParticipantcodeCompletedEventArgs> InvclientParticipantcodeCompleted;
-        public event System.EventHandler<InvautoSqroffenabledCompletedEventArgs> InvautoSqroffenabledCompleted;
-        public event System.EventHandler<InvclientsegmentenabledCompletedEventArgs> InvclientsegmentenabledCompleted;
-        public event System.EventHandler<btstinfoCompletedEventArgs> btstinfoCompleted;
-        public event System.EventHandler<NowinactiveclientCompletedEventArgs> NowinactiveclientCompleted;
-        public event System.EventHandler<NowclearassignCompletedEventArgs> NowclearassignCompleted;
-        public event System.EventHandler<getDelBillCompletedEventArgs> getDelBillCompleted;
-        public event System.EventHandler<ExpDelDetailsCompletedEventArgs> ExpDelDetailsCompleted;
-        public event System.EventHandler<ExportClientAsianFilesCompletedEventArgs> ExportClientAsianFilesCompleted;
-        public event System.EventHandler<getBTSTDetailsCompletedEventArgs> getBTSTDetailsCompleted;
-        public event System.EventHandler<GetFTDealerMastersCompletedEventArgs> GetFTDealerMastersCompleted;
-        public event System.EventHandler<GetCreditDetailsMasterCompletedEventArgs> GetCreditDetailsMasterCompleted;
-        public event System.EventHandler<ExportCreditDetailsCompletedEventArgs> ExportCreditDetailsCompleted;
-        public event System.EventHandler<getMarketRateCompletedEventArgs> getMarketRateCompleted;
-        public event System.EventHandler<UpdateCheckSQLCompletedEventArgs> UpdateCheckSQLCompleted;
-        public event System.EventHandler<getClientlisttableCompletedEventArgs> getClientlisttableCompleted;
         public event System.EventHandler<getUnregisteredSubBrokDetailsCompletedEventArgs> getUnregisteredSubBrokCompleted;
-        public event System.EventHandler<getUnregisteredSubBrokDetailsCompletedEventArgs> getUnregisteredSubBrokDetailsCompleted;
         public event System.EventHandler<ExportsierraCompletedEventArgs> ExportsierraCompleted;
         public event System.EventHandler<ConsolExportsierraCompletedEventArgs> ConsolExportsierraCompleted;
         public event System.EventHandler<getDataBindTagTableCompletedEventArgs> getDataBindTagTableCompleted;
@@ -40,7 +23,7 @@ namespace FenraTo.UtilityServiceProxy {
         public event System.EventHandler<ConsolidatedFileCompletedEventArgs> ConsolidatedFileCompleted;
         public event System.EventHandler<DownLoadConsolidatedFileCompletedEventArgs> DownLoadConsolidatedFileCompleted;
         public event System.EventHandler<getFDFilesCompletedEventArgs> getFDFilesCompleted;
-        public void InvclientParticipantcodeAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreProvider, object userState) {
+        public void InvclientParticipantcodeAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreProvider, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string tcProductfile = string.Empty;
                 try {
@@ -69,7 +52,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void InvautoSqroffenabledAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreProvider, object userState) {
+        public void InvautoSqroffenabledAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreProvider, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string tcProductfile = string.Empty;
                 try {
@@ -98,7 +81,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void InvclientsegmentenabledAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlymodified, int tnIgnoreprovider, int tnIncludeIPO, object userState) {
+        public void InvclientsegmentenabledAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlymodified, int tnIgnoreprovider, int tnIncludeIPO, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string tcProductfile = string.Empty;
                 try {
@@ -127,7 +110,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void btstinfoAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirm, bool tlOmnesysfile, int tnIgnoreProvider, object userState) {
+        public void btstinfoAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirm, bool tlOmnesysfile, int tnIgnoreProvider, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string tcbtstfile = string.Empty;
                 try {
@@ -156,7 +139,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void NowinactiveclientAsync(string tcFilepath, int tnIgnorefirm, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, bool tlOmnesysfile, object userState) {
+        public void NowinactiveclientAsync(string tcFilepath, int tnIgnorefirm, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, bool tlOmnesysfile, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string tcActivefile = string.Empty, tcInactiveclient = string.Empty;
                 try {
@@ -185,7 +168,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void NowclearassignAsync(string tcFilepath, int tnIgnorefirm, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAcrossdealer, bool tlOmnesysfile, object userState) {
+        public void NowclearassignAsync(string tcFilepath, int tnIgnorefirm, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAcrossdealer, bool tlOmnesysfile, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 string tcNowclexchange = string.Empty;
                 try {
@@ -214,7 +197,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void getDelBillAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string Option, object userState) {
+        public void getDelBillAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string Option, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 try {
                     if (TwoTier) {
@@ -242,7 +225,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void ExpDelDetailsAsync(List<ExchSpanMarginSC> lstExch, string OptionName, System.DateTime tdStartdate, System.DateTime tdEnddate, object userState) {
+        public void ExpDelDetailsAsync(List<ExchSpanMarginSC> lstExch, string OptionName, System.DateTime tdStartdate, System.DateTime tdEnddate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 try {
                     if (TwoTier) {
@@ -270,7 +253,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void ExportClientAsianFilesAsync(Model.ClientDealerMappingParamSC mMappingParamSC, object userState) {
+        public void ExportClientAsianFilesAsync(Model.ClientDealerMappingParamSC mMappingParamSC, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 try {
                     if (TwoTier) {
@@ -298,7 +281,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void getBTSTDetailsAsync(Model.ClientDealerMappingParamSC mMappingParamSC, object userState) {
+        public void getBTSTDetailsAsync(Model.ClientDealerMappingParamSC mMappingParamSC, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 try {
                     if (TwoTier) {
@@ -326,7 +309,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void GetFTDealerMastersAsync(object userState) {
+        public void GetFTDealerMastersAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 try {
                     if (TwoTier) {
@@ -354,7 +337,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void GetCreditDetailsMasterAsync(object userState) {
+        public void GetCreditDetailsMasterAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 try {
                     if (TwoTier) {
@@ -382,7 +365,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void ExportCreditDetailsAsync(Model.CreditDetailsParam mMappingParamSC, string tcOption, object userState) {
+        public void ExportCreditDetailsAsync(Model.CreditDetailsParam mMappingParamSC, string tcOption, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 try {
                     if (TwoTier) {
@@ -410,7 +393,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void getMarketRateAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, string tcScripfilter, object userState) {
+        public void getMarketRateAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, string tcScripfilter, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 try {
                     if (TwoTier) {
@@ -438,7 +421,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void UpdateCheckSQLAsync(int CheckAccountGroup, int CheckAccount, object userState) {
+        public void UpdateCheckSQLAsync(int CheckAccountGroup, int CheckAccount, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 try {
                     if (TwoTier) {
@@ -466,7 +449,7 @@ namespace FenraTo.UtilityServiceProxy {
             });
         }
 
-        public void getClientlisttableAsync(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend, object userState) {
+        public void getClientlisttableAsync(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 try {
                     if (TwoTier) {

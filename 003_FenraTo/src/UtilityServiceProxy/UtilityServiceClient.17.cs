@@ -12,7 +12,7 @@ namespace FenraTo.UtilityServiceProxy
         /// SaveUnRegiSubBrokCompleted on the UI dispatcher. The result array is ordered { result,
         /// output file name, zip }, so the completed event args read the values in that order.
         /// </summary>
-        public void SaveUnRegiSubBrokAsync(DateTime tdStartdate, DateTime tdEndDate, int tnDatasessionid, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcOffsetaccount, int tnProductcode, string tcProducttype, string tcBackend, string tcXmlFilename, object userState)
+        public void SaveUnRegiSubBrokAsync(DateTime tdStartdate, DateTime tdEndDate, int tnDatasessionid, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcOffsetaccount, int tnProductcode, string tcProducttype, string tcBackend, string tcXmlFilename, object userState = null)
         {
             // These locals are captured by the thread delegate and then by the dispatcher
             // delegate. The worker thread writes them and the UI thread reads them only after the
@@ -64,7 +64,7 @@ namespace FenraTo.UtilityServiceProxy
         /// Loads the details for the bank receipt file screen. The result is a single zip delivered
         /// through GetDetailsforBankRecFileCompleted.
         /// </summary>
-        public void GetDetailsforBankRecFileAsync(object userState)
+        public void GetDetailsforBankRecFileAsync(object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -93,7 +93,7 @@ namespace FenraTo.UtilityServiceProxy
         /// Imports a bank receipt file. The completed args carry { result, reversal zip }, in that
         /// order.
         /// </summary>
-        public void GetBankReceiptDataAsync(string tcImportfile, int tnAngleselection, Model.BankRecFileSC obj, object userState)
+        public void GetBankReceiptDataAsync(string tcImportfile, int tnAngleselection, Model.BankRecFileSC obj, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Model.clsZipFile loReversalfile = null;
@@ -126,7 +126,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// The result is a string, not a zip, so it starts as null.
         /// </summary>
-        public void AddLicenseActAsync(string lcFileName, string tcOption, object userState)
+        public void AddLicenseActAsync(string lcFileName, string tcOption, object userState = null)
         {
             string mResult = null;
             Exception _Exception = null;
@@ -155,7 +155,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// Builds a manual span journal entry. The exchange list is passed to either path as is.
         /// </summary>
-        public void GetManualSpanJVDetAsync(List<Model.getExchangemaster> tcExchange, DateTime ldStartDate, DateTime ldEndDate, string OptionName, string tcSeriescode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcSpecialjv, string tcOffsetaccount, int tnOnlyothershort, object userState)
+        public void GetManualSpanJVDetAsync(List<Model.getExchangemaster> tcExchange, DateTime ldStartDate, DateTime ldEndDate, string OptionName, string tcSeriescode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcSpecialjv, string tcOffsetaccount, int tnOnlyothershort, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -182,7 +182,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// Client pledge details. The args carry { result, XML file name }.
         /// </summary>
-        public void GetClientPldgeDetailsAsync(DateTime tdTransdate, DateTime tdMarketdate, int tnExchangepledge, object userState)
+        public void GetClientPldgeDetailsAsync(DateTime tdTransdate, DateTime tdMarketdate, int tnExchangepledge, object userState = null)
         {
             Model.clsZipFile mResult = null;
             string lcXmlFileName = string.Empty;
@@ -212,7 +212,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// Exports exchange pledge scrip. Only the main result goes into the completed args.
         /// </summary>
-        public void ExportExcPledgeScripAsync(DateTime tdTransactiondate, string tcXmlFile, string tcExchangecode, string tcOperation, object userState)
+        public void ExportExcPledgeScripAsync(DateTime tdTransactiondate, string tcXmlFile, string tcExchangecode, string tcOperation, object userState = null)
         {
             Model.clsZipFile mResult = null;
             // The remote contract places this out parameter last, unlike the other calls in this
@@ -242,7 +242,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// Reads the series master through the SEBI payout business class.
         /// </summary>
-        public void getSeriesMasterAsync(object userState)
+        public void getSeriesMasterAsync(object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -270,7 +270,7 @@ namespace FenraTo.UtilityServiceProxy
         /// Funds transfer details. The payment, receipt and journal series code and tag pairs are
         /// passed in the same order on both paths.
         /// </summary>
-        public void GetFundsTransferDetAsync(string tcFiletouse, int tnchkClientbocode, string tcFilepath, string tcPySeriescode, string tcPySeriestag, string tcReSeriescode, string tcReSeriestag, string tcJvSeriescode, string tcJvSeriestag, DateTime dtTransactiondate, string tcExchange, int tnPurpose, object userState)
+        public void GetFundsTransferDetAsync(string tcFiletouse, int tnchkClientbocode, string tcFilepath, string tcPySeriescode, string tcPySeriestag, string tcReSeriescode, string tcReSeriestag, string tcJvSeriescode, string tcJvSeriestag, DateTime dtTransactiondate, string tcExchange, int tnPurpose, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -298,7 +298,7 @@ namespace FenraTo.UtilityServiceProxy
         /// GST details for an exchange. Both the transaction date and the start and end range are
         /// passed on to the callee.
         /// </summary>
-        public void GetGstDetailsAsync(string tcExchange, DateTime tdTransDate, DateTime tdStartDate, DateTime tdEndDate, string tcoptionType, object userState)
+        public void GetGstDetailsAsync(string tcExchange, DateTime tdTransDate, DateTime tdStartDate, DateTime tdEndDate, string tcoptionType, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -326,7 +326,7 @@ namespace FenraTo.UtilityServiceProxy
         /// The business layer method here is getscsigstexp, while the remote operation is
         /// Expscsigstdet. Both receive the same date range.
         /// </summary>
-        public void ExpscsigstdetAsync(DateTime tdStarddate, DateTime tdEnddate, object userState)
+        public void ExpscsigstdetAsync(DateTime tdStarddate, DateTime tdEnddate, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -353,7 +353,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// Client ad hoc details for a date range, delivered as a single zip.
         /// </summary>
-        public void getClientAdhocDtlsAsync(DateTime tdStarddate, DateTime tdEnddate, object userState)
+        public void getClientAdhocDtlsAsync(DateTime tdStarddate, DateTime tdEnddate, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -380,7 +380,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// Receipt entry movement for one client. The args carry { result, file name }.
         /// </summary>
-        public void getReceiptEntryMovementAsync(string vClientCode, object userState)
+        public void getReceiptEntryMovementAsync(string vClientCode, object userState = null)
         {
             Model.clsZipFile mResult = null;
             // Starts as an empty string so the handler never sees null when the call fails early.
@@ -409,7 +409,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// Saves a receipt entry movement. The result is a bool and stays false if the call throws.
         /// </summary>
-        public void setReceiptEntryMovementAsync(string vReceiptSpanXmlFile, string vClientCode, object userState)
+        public void setReceiptEntryMovementAsync(string vReceiptSpanXmlFile, string vClientCode, object userState = null)
         {
             // Defaults to false, so a handler must check the error before treating false as a
             // rejection.
@@ -438,7 +438,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// Mobile trading export. The args carry { result, zip }.
         /// </summary>
-        public void FTMobileTradingAsync(Model.FTMobileTrading _Ftmobiletrading, string tcFirmfilter, int tnEntiredate, DateTime tdStartdate, DateTime tdEnddate, string tcVersioncontrol, int tnConverttoonline, int tnOnlymodified, object userState)
+        public void FTMobileTradingAsync(Model.FTMobileTrading _Ftmobiletrading, string tcFirmfilter, int tnEntiredate, DateTime tdStartdate, DateTime tdEnddate, string tcVersioncontrol, int tnConverttoonline, int tnOnlymodified, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Model.clsZipFile lozip = null;
@@ -466,7 +466,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// IPO file export through the mutual fund business class.
         /// </summary>
-        public void ipofileexpAsync(DateTime tdStartdate, DateTime tdEnddate, object userState)
+        public void ipofileexpAsync(DateTime tdStartdate, DateTime tdEnddate, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -493,7 +493,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// Payment receipt for a client up to an end date. The args carry { result, file name }.
         /// </summary>
-        public void getpaymentrecptAsync(string tcClientcode, DateTime tdEnddate, object userState)
+        public void getpaymentrecptAsync(string tcClientcode, DateTime tdEnddate, object userState = null)
         {
             Model.clsZipFile mResult = null;
             string vFileName = string.Empty;
@@ -522,7 +522,7 @@ namespace FenraTo.UtilityServiceProxy
         /// Dividend reconciliation. The business layer method is getDivReconcilation and the remote
         /// operation is getDividendReco.
         /// </summary>
-        public void getDividendRecoAsync(string tcClientcode, DateTime tdUptoDate, object userState)
+        public void getDividendRecoAsync(string tcClientcode, DateTime tdUptoDate, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
@@ -549,7 +549,7 @@ namespace FenraTo.UtilityServiceProxy
         /// <summary>
         /// Physical flag processing for a file and a main file name.
         /// </summary>
-        public void physicalflagAsync(string tcFilename, string tcMainFilename, object userState)
+        public void physicalflagAsync(string tcFilename, string tcMainFilename, object userState = null)
         {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;

@@ -8,7 +8,7 @@ namespace FenraTo.UtilityServiceProxy {
         /// Starts the dealer export on a pool thread and returns at once. The completed event is
         /// raised later on the WPF dispatcher, so handlers may touch UI controls directly.
         /// </summary>
-        public void dealer2fapswAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlyactiveclient, string tcVersionnumber, bool tlOmnesysfile, string tcfilename, object userState) {
+        public void dealer2fapswAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlyactiveclient, string tcVersionnumber, bool tlOmnesysfile, string tcfilename, object userState = null) {
             // Nothing observes this task. Any failure has to be caught inside the body and carried
             // to the event, or it would be lost.
             System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -54,7 +54,7 @@ namespace FenraTo.UtilityServiceProxy {
         /// Posts payment entries in the background and reports the zip result together with two
         /// file names on the UI thread.
         /// </summary>
-        public void updatepaymententriesAsync(string tcxmlfilename, string tcJvseriescode, string tcDebitac, string tcNarration1, string tcNarration2, string tcNarration3, string tcNarration4, System.DateTime tdJvdate, string tcReceiptseriescode, string tcbankcode, string tcChequenumber, object userState) {
+        public void updatepaymententriesAsync(string tcxmlfilename, string tcJvseriescode, string tcDebitac, string tcNarration1, string tcNarration2, string tcNarration3, string tcNarration4, System.DateTime tdJvdate, string tcReceiptseriescode, string tcbankcode, string tcChequenumber, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
@@ -90,7 +90,7 @@ namespace FenraTo.UtilityServiceProxy {
         /// <summary>
         /// Flags or clears dormant accounts from the given file and reports a single string result.
         /// </summary>
-        public void UpdateDormantAccAsync(string tcDormantAccfile, bool tldormant, string tcRemark, object userState) {
+        public void UpdateDormantAccAsync(string tcDormantAccfile, bool tldormant, string tcRemark, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Exception _Exception = null;
                 string mResult = null;
@@ -119,7 +119,7 @@ namespace FenraTo.UtilityServiceProxy {
         /// <summary>
         /// Converts offline net positions to online. Only the list result reaches the handler.
         /// </summary>
-        public void OfflinenettoonlineAsync(Model.FTMobileTrading _Ftmobiletrading, string tcFirmfilter, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcVersioncontrol, int tnConverttoonline, int tnOnlymodified, int tcTempid, string tcFilename, int tcTempid2, int tcTempid3, object userState) {
+        public void OfflinenettoonlineAsync(Model.FTMobileTrading _Ftmobiletrading, string tcFirmfilter, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcVersioncontrol, int tnConverttoonline, int tnOnlymodified, int tcTempid, string tcFilename, int tcTempid2, int tcTempid3, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
                 Model.clsZipFile Rectfile;
                 Exception _Exception = null;

@@ -186,25 +186,5 @@ namespace FenraTo.UtilityServiceProxy {
         public void GetDealerclmappingAsync(Model.ClientDealerMappingParamSC mMappingParamSC, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => this.GetDealerclmappingWorker(mMappingParamSC, userState));
         }
-
-        public void InvclientParticipantcodeAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreProvider, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvclientParticipantcodeWorker(tcFilepath, tnEntireclient, tcClientlike, tnOnlyactiveclient, tcFirmfilter, tcVersionnumber, tlOmnesysfile, tnTimeselection, tdStartdate, tdEnddate, tnIgnoreProvider, userState));
-        }
-
-        public void InvautoSqroffenabledAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreProvider, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvautoSqroffenabledWorker(tcFilepath, tnEntireclient, tcClientlike, tnOnlyactiveclient, tcFirmfilter, tcVersionnumber, tlOmnesysfile, tnTimeselection, tdStartdate, tdEnddate, tnIgnoreProvider, userState));
-        }
-
-        public void InvclientsegmentenabledAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlymodified, int tnIgnoreprovider, int tnIncludeIPO, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvclientsegmentenabledWorker(tcFilepath, tnEntireclient, tcClientlike, tnOnlyactiveclient, tcFirmfilter, tcVersionnumber, tlOmnesysfile, tnTimeselection, tdStartdate, tdEnddate, tnOnlymodified, tnIgnoreprovider, tnIncludeIPO, userState));
-        }
-
-        public void btstinfoAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirm, bool tlOmnesysfile, int tnIgnoreProvider, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.btstinfoWorker(tcFilepath, tnEntireclient, tcClientlike, tnOnlyactiveclient, tcFirmfilter, tcVersionnumber, tnTimeselection, tdStartdate, tdEnddate, tnIgnorefirm, tlOmnesysfile, tnIgnoreProvider, userState));
-        }
-
-        public void NowinactiveclientAsync(string tcFilepath, int tnIgnorefirm, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, bool tlOmnesysfile, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.NowinactiveclientWorker(tcFilepath, tnIgnorefirm, tnEntiredate, tdStartdate, tdEnddate, tlOmnesysfile, userState));
-        }
     }
 }

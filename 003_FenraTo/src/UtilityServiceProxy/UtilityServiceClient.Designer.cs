@@ -48,16 +48,5 @@ namespace FenraTo.UtilityServiceProxy {
         public event System.EventHandler<UpdateDormantAccCompletedEventArgs> UpdateDormantAccCompleted;
         
         public event System.EventHandler<OfflinenettoonlineCompletedEventArgs> OfflinenettoonlineCompleted;
-        
-        public void SEBIMTFpositionAsync(Model.FTPositionExportParam vParam, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                try {
-                    this.Channel.SEBIMTFposition(vParam);
-                }
-                catch (System.Exception ex) {
-                    this.OnSEBIMTFpositionCompleted(userState, ex);
-                }
-            });
-        }
     }
 }
