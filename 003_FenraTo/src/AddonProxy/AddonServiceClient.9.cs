@@ -1,7 +1,7 @@
 namespace FenraTo.AddonProxy {
     using System;
     using System.Collections.Generic;
-    using WELVAVEX.Model;
+    using Model;
     using System.ServiceModel;
     using System.ServiceModel.Description;
     using System.ServiceModel.Dispatcher;

@@ -3,9 +3,9 @@ using System.Diagnostics;
 using System.ServiceModel;
 using System.ComponentModel;
 using System.Collections.Generic;
-using AddonModules.Model.Login;
+using Model.Login;
 using System.Windows;
-using TalteTra;using AddonModules.Model;
+using TalteTra;using Model;
 
 
 namespace FenraTo.AddonProxy

@@ -1,4 +1,4 @@
-using LDMain.Model;
+using Model;
 using System;
 using System.ComponentModel;
 namespace FenraTo.DayToDayProxy {

@@ -1,5 +1,4 @@
 using System;
-using Model = LD.Model;
 using BLL = LD.BLL;
 using System.Windows;
 using System.Collections.Generic;
@@ -531,7 +530,7 @@ namespace FenraTo.ImportProxy
         public void getDpDetailsAsync(object userState = null)
         {
             Exception _Exception = null;
-            LD.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
 
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -604,7 +603,7 @@ namespace FenraTo.ImportProxy
             Exception _Exception = null;
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                LD.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                      ImportService _ImportClient;
@@ -640,8 +639,8 @@ namespace FenraTo.ImportProxy
 
                System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                 LD.Model.clsZipFile mResult = null;
-                 LD.Model.clsZipFile vFileDetail =null;
+                 Model.clsZipFile mResult = null;
+                 Model.clsZipFile vFileDetail =null;
                 try
                 {
                      ImportService _ImportClient;
@@ -677,8 +676,8 @@ namespace FenraTo.ImportProxy
 
                 System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                 LD.Model.clsZipFile mResult = null;
-                 LD.Model.clsZipFile vFileDetail=null;
+                 Model.clsZipFile mResult = null;
+                 Model.clsZipFile vFileDetail=null;
                 try
                 {
                      ImportService _ImportClient;
@@ -716,8 +715,8 @@ namespace FenraTo.ImportProxy
             Exception _Exception = null;
              System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                 LD.Model.clsZipFile mResult = null;
-                 LD.Model.clsZipFile vFileDetail =null;
+                 Model.clsZipFile mResult = null;
+                 Model.clsZipFile vFileDetail =null;
                 try
                 {
                      ImportService _ImportClient;
@@ -752,9 +751,9 @@ namespace FenraTo.ImportProxy
             Exception _Exception = null;
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                 LD.Model.clsZipFile mResult = null;
+                 Model.clsZipFile mResult = null;
                  string tcFileimport = string.Empty;
-                 LD.Model.clsZipFile vFileDetail = null;
+                 Model.clsZipFile vFileDetail = null;
                 try
                 {
                      ImportService _ImportClient;
@@ -815,7 +814,7 @@ namespace FenraTo.ImportProxy
             });
         }
 
-        public LD.Model.clsZipFile getSeriesBankDetails()
+        public Model.clsZipFile getSeriesBankDetails()
         {
             return Channel.getSeriesBankDetails();
         }
@@ -825,7 +824,7 @@ namespace FenraTo.ImportProxy
             Exception _Exception = null;
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                LD.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                      ImportService _ImportClient;
@@ -860,8 +859,8 @@ namespace FenraTo.ImportProxy
             Exception _Exception = null;
                  System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                 LD.Model.clsZipFile mResult = null;
-                 LD.Model.clsZipFile vFileDetail =null;
+                 Model.clsZipFile mResult = null;
+                 Model.clsZipFile vFileDetail =null;
                 try
                 {
                      ImportService _ImportClient;
@@ -897,8 +896,8 @@ namespace FenraTo.ImportProxy
             Exception _Exception = null;
                  System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                 LD.Model.clsZipFile mResult = null;
-                 LD.Model.clsZipFile vFileDetail =null;
+                 Model.clsZipFile mResult = null;
+                 Model.clsZipFile vFileDetail =null;
                 try
                 {
                      ImportService _ImportClient;
@@ -934,7 +933,7 @@ namespace FenraTo.ImportProxy
             Exception _Exception = null;
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                 LD.Model.clsZipFile mResult = null;
+                 Model.clsZipFile mResult = null;
                 try
                 {
                      ImportService _ImportClient;
@@ -1044,8 +1043,8 @@ namespace FenraTo.ImportProxy
             Exception _Exception = null;
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                 LD.Model.clsZipFile mResult = null;
-                 LD.Model.clsZipFile vFileDetail=null;
+                 Model.clsZipFile mResult = null;
+                 Model.clsZipFile vFileDetail=null;
                 try
                 {
                      ImportService _ImportClient;
@@ -1081,10 +1080,10 @@ namespace FenraTo.ImportProxy
             Exception _Exception = null;
              System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
-                 LD.Model.clsZipFile mResult = null;
+                 Model.clsZipFile mResult = null;
                  string tcBannedscrips = string.Empty;
                  string tcUnbannedscrips = string.Empty;
-                 LD.Model.clsZipFile vFileDetail=null;
+                 Model.clsZipFile vFileDetail=null;
                 try
                 {
                      ImportService _ImportClient;

@@ -15,7 +15,7 @@ using FenraTo.MainReportProxy;
 using LD.Hub.Controller.EntityModel;
 using Model;
 using COMMON;
-using LD.Hub.Model;
+using Model;
 using LD.Classes;
 using System.ServiceModel.Description;
 using LD.Hub.ModelBase;

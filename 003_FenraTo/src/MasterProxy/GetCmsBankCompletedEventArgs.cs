@@ -1,6 +1,6 @@
 using System;
 using System.Collections.Generic;
-using LDMain.Model;
+using Model;
 
 namespace FenraTo.MasterProxy
 {

@@ -1,5 +1,5 @@
 using System;
-using LDMain.Model;
+using Model;
 
 namespace FenraTo.MasterProxy
 {

@@ -21,7 +21,7 @@ namespace FenraTo.MasterProxy {
 					throw e;
 				} });
 		}
-    public void GetAMLProfileCodeeOprAsync(LD.Model.GetAMLProfileCode vAMLParam, string UserAction, object userState = null) {
+    public void GetAMLProfileCodeeOprAsync(Model.GetAMLProfileCode vAMLParam, string UserAction, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
 				try {
 					base.Channel.GetAMLProfileCodeeOpr(vAMLParam, UserAction);
@@ -93,7 +93,7 @@ namespace FenraTo.MasterProxy {
 					throw e;
 				} });
 		}
-    public void getClientNameAsync(LD.Model.GetCtclTerminalMaster client, object userState = null) {
+    public void getClientNameAsync(Model.GetCtclTerminalMaster client, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
 				try {
 					base.Channel.getClientName(client);
@@ -102,7 +102,7 @@ namespace FenraTo.MasterProxy {
 					throw e;
 				} });
 		}
-    public void GetCTCLTerminalOprAsync(LD.Model.GetCtclTerminalMaster vCTCLParam, string UserAction, object userState = null) {
+    public void GetCTCLTerminalOprAsync(Model.GetCtclTerminalMaster vCTCLParam, string UserAction, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
 				try {
 					base.Channel.GetCTCLTerminalOpr(vCTCLParam, UserAction);

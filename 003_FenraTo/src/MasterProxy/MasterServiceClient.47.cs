@@ -21,7 +21,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 // Stays null when the call throws, so handlers must check the Error of the event
                 // args before reading the result.
-                FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                     // When TwoTier is set, the business layer runs in this process under
@@ -125,7 +125,7 @@ namespace FenraTo.MasterProxy {
             {
 
                 System.Exception _Exception = null;
-                FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)
@@ -173,7 +173,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                // The output type starts empty, so a failed call reports an empty string rather
                // than null.
-               string p_OutputType= string.Empty; FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+               string p_OutputType= string.Empty; Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)
@@ -261,7 +261,7 @@ namespace FenraTo.MasterProxy {
 
 
                 System.Exception _Exception = null;
-                FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)
@@ -347,7 +347,7 @@ namespace FenraTo.MasterProxy {
 
 
                 System.Exception _Exception = null;
-                string p_OutputType = string.Empty; FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                string p_OutputType = string.Empty; Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)
@@ -446,7 +446,7 @@ namespace FenraTo.MasterProxy {
 
 
                 System.Exception _Exception = null;
-                FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)
@@ -539,7 +539,7 @@ namespace FenraTo.MasterProxy {
 
                 System.Exception _Exception = null;
                 // The output type is reported as an empty string when the call fails.
-                string p_OutputType = string.Empty; FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                string p_OutputType = string.Empty; Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)
@@ -585,7 +585,7 @@ namespace FenraTo.MasterProxy {
 
 
                 System.Exception _Exception = null;
-                FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)
@@ -629,7 +629,7 @@ namespace FenraTo.MasterProxy {
 
 
                 System.Exception _Exception = null;
-                FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)
@@ -719,7 +719,7 @@ namespace FenraTo.MasterProxy {
 
 
                 System.Exception _Exception = null;
-                string p_OutputType = string.Empty; FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                string p_OutputType = string.Empty; Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)
@@ -764,7 +764,7 @@ namespace FenraTo.MasterProxy {
 
 
                 System.Exception _Exception = null;
-                FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)
@@ -858,7 +858,7 @@ namespace FenraTo.MasterProxy {
                // Defaults to 0, so a failed call reports a count of zero.
                int count =0;
                 System.Exception _Exception = null;
-                FenraTo.MasterProxy.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                     if (this.TwoTier)

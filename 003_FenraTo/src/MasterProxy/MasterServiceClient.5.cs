@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.ServiceModel;
 using System.ServiceModel.Channels;
-using FenraTo.Model;
+using Model;
 
 namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService
@@ -259,7 +259,7 @@ namespace FenraTo.MasterProxy {
         /// vCnvrtFlds_02YN and vCnvrtFlds_YN20 are adjacent strings. Passing them swapped still
         /// compiles.
         /// </summary>
-        public string SetExchangeParameterCkrMkr(out string gMessage, List<FenraTo.Model.getExchangeParameterCheckerMaker> vExchangeParameterCkrMkrList, string vCnvrtFlds_02YN, string vCnvrtFlds_YN20, int naspuniqueid)
+        public string SetExchangeParameterCkrMkr(out string gMessage, List<Model.getExchangeParameterCheckerMaker> vExchangeParameterCkrMkrList, string vCnvrtFlds_02YN, string vCnvrtFlds_YN20, int naspuniqueid)
         {
             return base.Channel.SetExchangeParameterCkrMkr(out gMessage, vExchangeParameterCkrMkrList, vCnvrtFlds_02YN, vCnvrtFlds_YN20, naspuniqueid);
         }

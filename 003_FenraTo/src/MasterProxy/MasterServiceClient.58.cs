@@ -11,7 +11,7 @@ namespace FenraTo.MasterProxy {
         /// dispatcher hop. RoleButton is read from the field at the moment of the call, not passed
         /// in.
         /// </summary>
-        private void RaisegetGroupExchangeBookCompleted(FenraTo.Model.clsZipFile mResult, int vCount, System.Exception _Exception, object userState) {
+        private void RaisegetGroupExchangeBookCompleted(Model.clsZipFile mResult, int vCount, System.Exception _Exception, object userState) {
             if ((this.getGroupExchangeBookCompleted != null))
             {
                 // Index order mResult, vCount, RoleButton must match what
@@ -27,7 +27,7 @@ namespace FenraTo.MasterProxy {
         /// goes through a new service client. It then posts the result to the UI thread, so
         /// handlers can touch WPF controls directly.
         /// </summary>
-        private void Oncoin_getGroupExchangeBookDetailCompleted(FenraTo.Model.getExchangeBooktype vExchParam, string UserAction, object userState) {
+        private void Oncoin_getGroupExchangeBookDetailCompleted(Model.getExchangeBooktype vExchParam, string UserAction, object userState) {
             System.Exception _Exception = null;
             string mResult = null;
             try
@@ -67,7 +67,7 @@ namespace FenraTo.MasterProxy {
             System.Exception _Exception = null;
             // Stays null when the lookup throws, so the handler sees a null Result together with
             // the error.
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -97,11 +97,11 @@ namespace FenraTo.MasterProxy {
         #region getAccountGroupDetail
         private void Oncoin_getAccountGroupDetailCompleted(System.Nullable<int> RecordNum, bool AllRecords, string OptionType, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             int vCount = 0;
             // Filled as a second result set beside mResult and passed to the handler as the fourth
             // element.
-            FenraTo.Model.clsZipFile AccountGroup = null;
+            Model.clsZipFile AccountGroup = null;
             try
             {
                 if (TwoTier)
@@ -140,7 +140,7 @@ namespace FenraTo.MasterProxy {
         }
         #endregion
         #region getAccountGroupMaster
-        private void Oncoin_getAccountGroupMasterCompleted(FenraTo.Model.getAccountGroup vExchParam, string UserAction, object userState) {
+        private void Oncoin_getAccountGroupMasterCompleted(Model.getAccountGroup vExchParam, string UserAction, object userState) {
             System.Exception _Exception = null;
             // The string result stays null when the call throws.
             string mResult = null;
@@ -171,7 +171,7 @@ namespace FenraTo.MasterProxy {
         }
         #endregion
         #region getGroupCodeUpdate
-        private void Oncoin_getGroupCodeUpdateCompleted(FenraTo.Model.getAccountGroup vActGrpParam, string UserAction, object userState) {
+        private void Oncoin_getGroupCodeUpdateCompleted(Model.getAccountGroup vActGrpParam, string UserAction, object userState) {
             System.Exception _Exception = null;
             string mResult = null;
             try
@@ -204,7 +204,7 @@ namespace FenraTo.MasterProxy {
         #region getAccountGroupCombo
         private void Oncoin_getAccountGroupComboCompleted(object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -234,7 +234,7 @@ namespace FenraTo.MasterProxy {
         #region CheckGroupCode
         private void OnCheckGroupCodeCompleted(string ActGroupCode, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -264,7 +264,7 @@ namespace FenraTo.MasterProxy {
         #region getGlobalChargesDetails
         private void Oncoin_getGlobalChargesDetailsCompleted(System.Nullable<int> RecordNum, bool AllRecords, string lcClientCode, string tcOptionType, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             int vCount = 0;
             try
             {
@@ -299,7 +299,7 @@ namespace FenraTo.MasterProxy {
         }
         #endregion
         #region getGlobalChargesUpdate
-        private void Oncoin_getGlobalChargesUpdateCompleted(FenraTo.Model.getglobalcharges vGlobalParm, string UserAction, object userState) {
+        private void Oncoin_getGlobalChargesUpdateCompleted(Model.getglobalcharges vGlobalParm, string UserAction, object userState) {
             System.Exception _Exception = null;
             string mResult = null;
             try
@@ -332,7 +332,7 @@ namespace FenraTo.MasterProxy {
         #region getChargesUpdateDetails
         private void Oncoin_getChargesUpdateDetailsCompleted(string lcClientCode, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -363,7 +363,7 @@ namespace FenraTo.MasterProxy {
         #region getChargesMasterGrid
         private void Oncoin_getChargesMasterGridCompleted(object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -393,7 +393,7 @@ namespace FenraTo.MasterProxy {
         #region ClientMasterInfo
         private void OnClientMasterInfoCompleted(System.Nullable<int> CurrentRecord, string tcClientCode, string tcCallingfrom, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             int vCount = 0;
             // The position of the current record, filled by the lookup; stays 0 on failure.
             int CurrPos = 0;
@@ -509,7 +509,7 @@ namespace FenraTo.MasterProxy {
         #region getSearchClient
         private void OnGetSearchClientCompleted(string lcfilter, string SingleClData, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -541,7 +541,7 @@ namespace FenraTo.MasterProxy {
         #region getSearchClientDtls
         private void OngetSearchClientDtlsCompleted(string lcfilter, string SingleClData, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -571,7 +571,7 @@ namespace FenraTo.MasterProxy {
         #region getClientSearchbyClientCode
         private void OngetClientSearchbyClientCodeCompleted(string lcfilter, string lcOption, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -601,7 +601,7 @@ namespace FenraTo.MasterProxy {
         #region getISINCodebyScripCode
         private void OngetISINCodebyScripCodeCompleted(string lcfilter, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -631,7 +631,7 @@ namespace FenraTo.MasterProxy {
         #region getDirectClCodedet
         private void OngetDirectClCodedetCompleted(string maincode, string directcode, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -661,7 +661,7 @@ namespace FenraTo.MasterProxy {
         #region clientMaster
         private void OnclientMasterCompleted(string tcClientCode, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             try
             {
                 if (TwoTier)
@@ -693,7 +693,7 @@ namespace FenraTo.MasterProxy {
         #region getClientCount
         private void OngetClientCountCompleted(System.Nullable<int> CurrentRecord, bool AllRecords, object userState) {
             System.Exception _Exception = null;
-            FenraTo.Model.clsZipFile mResult = null;
+            Model.clsZipFile mResult = null;
             // Stays 0 if the call fails before the count is set.
             int vCount = 0;
             try

@@ -621,8 +621,6 @@ namespace FenraTo.MasterProxy {
         
         private System.EventHandler<FenraTo.MasterProxy.CMSBankCompletedEventArgs> CMSBankOperationCompleted;
         
-        private System.EventHandler<FenraTo.MasterProxy.ModifyDataOperationCompletedEventArgs> ModifyDataOperationCompleted;
-        
         private System.EventHandler<FenraTo.MasterProxy.getBankCodeDetailsCompletedEventArgs> getBankCodeDetailsOperationCompleted;
         
         private System.EventHandler<FenraTo.MasterProxy.getMastersCompletedEventArgs> getMastersOperationCompleted;

@@ -1,6 +1,6 @@
 namespace FenraTo.QueryDataProxy
 {
-    using LDMain.Model;
+    using Model;
     using System;
     using System.CodeDom.Compiler;
     using System.Collections.Generic;

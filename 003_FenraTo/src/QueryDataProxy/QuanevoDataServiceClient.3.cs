@@ -4,7 +4,7 @@ namespace FenraTo.QueryDataProxy {
     using System.CodeDom.Compiler;
     using System.ServiceModel;
     using System.Collections.Generic;
-    using LD.Model;
+    using Model;
     using TalteTra;
     using LDAddOn.Reports;
     using System.Windows.Forms;

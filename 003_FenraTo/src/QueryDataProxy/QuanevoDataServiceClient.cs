@@ -20,7 +20,7 @@ public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<Q
     /// (several ints or several DateTimes in a row), so swapping two of them still compiles but
     /// sends the wrong value to the server.
     /// </summary>
-    public FenraTo.Model.clsZipFile getDematpluspledgeholding(int tnAngleselection, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcStartclientnamefilter, string tcEndclientnamefilter, string tcStartclientcode, string tcEndclientcode, int tnPickupLtp, System.DateTime tdMarketdate, int tnProductbreakup)
+    public Model.clsZipFile getDematpluspledgeholding(int tnAngleselection, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcStartclientnamefilter, string tcEndclientnamefilter, string tcStartclientcode, string tcEndclientcode, int tnPickupLtp, System.DateTime tdMarketdate, int tnProductbreakup)
     {
         // base.Channel opens the client on first use. A failed call raises a communication or
         // fault exception, and after a channel fault this instance has to be replaced before it
@@ -28,12 +28,12 @@ public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<Q
         return base.Channel.getDematpluspledgeholding(tnAngleselection, tdStartdate, tdEnddate, tcClientfilter, tcStartclientnamefilter, tcEndclientnamefilter, tcStartclientcode, tcEndclientcode, tnPickupLtp, tdMarketdate, tnProductbreakup);
     }
 
-    public FenraTo.Model.clsZipFile getShareIODematDosFile(string Clientcodes, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria)
+    public Model.clsZipFile getShareIODematDosFile(string Clientcodes, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria)
     {
         return base.Channel.getShareIODematDosFile(Clientcodes, objNotionalPrfLossFilterCriteria);
     }
 
-    public FenraTo.Model.clsZipFile getPoolDetails(Model.PoolDetailsparam param)
+    public Model.clsZipFile getPoolDetails(Model.PoolDetailsparam param)
     {
         return base.Channel.getPoolDetails(param);
     }
@@ -41,7 +41,7 @@ public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<Q
     /// DOSPoolDetails takes the same parameter object as getPoolDetails but calls a separate
     /// operation on the service.
     /// </summary>
-    public FenraTo.Model.clsZipFile DOSPoolDetails(Model.PoolDetailsparam param)
+    public Model.clsZipFile DOSPoolDetails(Model.PoolDetailsparam param)
     {
         return base.Channel.DOSPoolDetails(param);
     }
@@ -76,14 +76,14 @@ public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<Q
     /// <summary>
     /// This procedure is a server function called from Notional Transfer screen. 
     /// </summary>
-    public FenraTo.Model.clsZipFile getNotionalTransfer(out string tcFiletoimport, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcRcbdlfile, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, System.DateTime tdExecutiondate, string tcFiletype)
+    public Model.clsZipFile getNotionalTransfer(out string tcFiletoimport, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcRcbdlfile, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, System.DateTime tdExecutiondate, string tcFiletype)
     {
         // tcFiletoimport comes back from the server. The export calls take a tcFiletoimport
         // argument, so this value can be passed on to them.
         return base.Channel.getNotionalTransfer(out tcFiletoimport, tcExchangecode, tcBooktypecode, tnSettlement, tcRcbdlfile, tdTransactiondate, tcBooktype, tcDepository, tcExchangeOperation, tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tdExecutiondate, tcFiletype);
     }
 
-    public FenraTo.Model.clsZipFile getNotionalTransferDosFile(string tcDepository, string tcAddress, string tcDpId, string tcFileName, string tcExchange, string tcBookType, int tnSettlement, string tcCMBPID, System.DateTime tdExecutionDate, string tcOutputFileName, int tnNoOfCopies, int tnExtraBlankLine, string tcAction)
+    public Model.clsZipFile getNotionalTransferDosFile(string tcDepository, string tcAddress, string tcDpId, string tcFileName, string tcExchange, string tcBookType, int tnSettlement, string tcCMBPID, System.DateTime tdExecutionDate, string tcOutputFileName, int tnNoOfCopies, int tnExtraBlankLine, string tcAction)
     {
         return base.Channel.getNotionalTransferDosFile(tcDepository, tcAddress, tcDpId, tcFileName, tcExchange, tcBookType, tnSettlement, tcCMBPID, tdExecutionDate, tcOutputFileName, tnNoOfCopies, tnExtraBlankLine, tcAction);
     }
@@ -91,7 +91,7 @@ public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<Q
     /// <summary>
     /// Export procedure is the common procedure called from most of the export menu.
     /// </summary>
-    public String ExportNotionalTransfer(out FenraTo.Model.clsZipFile vFileDetail, string tcXmlfile, System.DateTime tdExecutiondate, int tnDirectexport, int tnTransnet, int tnSettlementPocket, string tcDepository, string tcOperation, string tcExchangecode, int tnSettlement, string tcGroupCode, string tcDpCode, string tcFiletoimport)
+    public String ExportNotionalTransfer(out Model.clsZipFile vFileDetail, string tcXmlfile, System.DateTime tdExecutiondate, int tnDirectexport, int tnTransnet, int tnSettlementPocket, string tcDepository, string tcOperation, string tcExchangecode, int tnSettlement, string tcGroupCode, string tcDpCode, string tcFiletoimport)
     {
         // This returns a string and delivers the file through vFileDetail. Callers need to read
         // both, because the zip package does not come back as the return value.
@@ -113,7 +113,7 @@ public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<Q
         return base.Channel.ExportDeliveryPosition(tcXmlfile, tcDpCode, tnSpeedeformat, tnDirectexport, tdExecutiondate, tnNsdledpm, tcDepository, tnTransnet, tcFiletoimport, tdTransDate);
     }
 
-    public FenraTo.Model.clsZipFile GetDpName()
+    public Model.clsZipFile GetDpName()
     {
         return base.Channel.GetDpName();
     }

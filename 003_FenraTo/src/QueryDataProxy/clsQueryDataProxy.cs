@@ -5,9 +5,16 @@ namespace FenraTo.QueryDataProxy
 
 
 
+    #region ClientControlDetails
 
+    #endregion
+    #region ClientControlExchPref
 
+    #endregion
+    #region ClientControl
 
+    #endregion
+    #region Clientcontrolbreakup
 
     #endregion
 

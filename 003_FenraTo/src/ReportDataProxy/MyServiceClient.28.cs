@@ -4,7 +4,7 @@ namespace FenraTo.ReportDataProxy {
         /// Looks up the shortage report name for the given delivery entity. Raises
         /// GetShortageReportNameCompleted with either the name or the caught exception.
         /// </summary>
-        private void OnBeginGetShortageReportName(FenraTo.ReportDataProxy.Model.ShortageDeliveryEntity objShortageDeliveryEntity, object userState) {
+        private void OnBeginGetShortageReportName(Model.ShortageDeliveryEntity objShortageDeliveryEntity, object userState) {
             // Assigned only on the remote branch. The in-process branch never touches it.
             MyServiceClient client;
             System.Exception exception = null;
@@ -38,16 +38,16 @@ namespace FenraTo.ReportDataProxy {
         /// yields an output file name, a save file, two save messages and a CSV file name. All six
         /// are raised together on one event.
         /// </summary>
-        private void OnBeginRefreshBenChgParam(FenraTo.ReportDataProxy.Model.BenCharParam vBenCharParam, string cOptionName, string LDDalvezoBranch, object userState) {
+        private void OnBeginRefreshBenChgParam(Model.BenCharParam vBenCharParam, string cOptionName, string LDDalvezoBranch, object userState) {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
             // These start out empty or null so the event always has values to carry, even when the
             // call fails. Out arguments write straight into these locals, so any outs the
             // in-process service set before throwing still reach the event alongside the
             // exception.
             string tcOutputfile = string.Empty;
-            FenraTo.ReportDataProxy.Model.clsZipFile SaveFile = null;
+            Model.clsZipFile SaveFile = null;
             string jvSaveFileMsg = string.Empty;
             string dpSaveFileMsg = string.Empty;
             string CsvFileName = string.Empty;
@@ -87,7 +87,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {
@@ -111,10 +111,10 @@ namespace FenraTo.ReportDataProxy {
         /// Builds the beneficiary client charges PDF for the date range. The flags, entry date,
         /// offset code list and range type are passed through unchanged on both paths.
         /// </summary>
-        private void OnBeginGetBenificiaryClientPDF(System.DateTime tdStartdate, System.DateTime tdEnddate, string telnoFen, string filename, int clientWise, string Address1, string address2, string cBothSide, bool bBenToPool, bool bOffMkt, bool bIntSettle, System.DateTime tdEntryDate, System.Collections.Generic.List<FenraTo.ReportDataProxy.Model.dpChargesOffSet> ListCode, string RangeType, object userState) {
+        private void OnBeginGetBenificiaryClientPDF(System.DateTime tdStartdate, System.DateTime tdEnddate, string telnoFen, string filename, int clientWise, string Address1, string address2, string cBothSide, bool bBenToPool, bool bOffMkt, bool bIntSettle, System.DateTime tdEntryDate, System.Collections.Generic.List<Model.dpChargesOffSet> ListCode, string RangeType, object userState) {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
             
             try
             {
@@ -142,7 +142,7 @@ namespace FenraTo.ReportDataProxy {
         private void OnBeginGetSpaninterestcalculationPDF(string firm, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnCreditInterest, int tnExcludefo, int tnSetoff, string tcExchangecode, int tnIncludemargin, double tnChargeabove, string telnoFen, string filename, int clientWise, string Address1, string address2, object userState) {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
             
             try
             {
@@ -168,7 +168,7 @@ namespace FenraTo.ReportDataProxy {
         private void OnBeginGetPayoutInstruction(long tnLastserialno, string tcSlipbookxmlfile, string tcDpid, string tcDepository, int tnOptionselected, string tcExchangecode, System.DateTime tdExecutiondate, int tnEntireserialno, long tnStartserial, long tnEndserial, string tcParentbroker, string tcOperation, int tnReinitialize, int tnClubisin, string tcOrderby, object userState) {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
             
             try
             {
@@ -198,7 +198,7 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             // This request returns a list of files rather than a single file. A failed call leaves
             // the list null, not empty.
-            System.Collections.Generic.List<FenraTo.ReportDataProxy.Model.clsZipFile> result = null;
+            System.Collections.Generic.List<Model.clsZipFile> result = null;
 
             try
             {
@@ -227,7 +227,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {
@@ -255,7 +255,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {
@@ -282,7 +282,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {
@@ -310,7 +310,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {
@@ -337,7 +337,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {
@@ -364,7 +364,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {
@@ -390,7 +390,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {
@@ -416,7 +416,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {
@@ -443,7 +443,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {
@@ -469,7 +469,7 @@ namespace FenraTo.ReportDataProxy {
         {
             MyServiceClient client;
             System.Exception exception = null;
-            FenraTo.ReportDataProxy.Model.clsZipFile result = null;
+            Model.clsZipFile result = null;
 
             try
             {

@@ -181,12 +181,12 @@ namespace FenraTo.ReportProgressDuplexProxy {
                     }, this.onEndgetCashSegmentDetailsPDFDelegate, this.ongetCashSegmentDetailsPDFCompletedDelegate, userState);
         }
 
-        public void getClientTransDtlsPDF(string tcClientFile, WELVAVEX.Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) {
+        public void getClientTransDtlsPDF(string tcClientFile, Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) {
             base.Channel.getClientTransDtlsPDF(tcClientFile, objNotionalProfitLoss);
         }
 
         [System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced)]
-        public System.IAsyncResult BegingetClientTransDtlsPDF(string tcClientFile, WELVAVEX.Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, System.AsyncCallback callback, object asyncState) {
+        public System.IAsyncResult BegingetClientTransDtlsPDF(string tcClientFile, Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, System.AsyncCallback callback, object asyncState) {
             return base.Channel.BegingetClientTransDtlsPDF(tcClientFile, objNotionalProfitLoss, callback, asyncState);
         }
 
@@ -197,7 +197,7 @@ namespace FenraTo.ReportProgressDuplexProxy {
 
         private System.IAsyncResult OnBegingetClientTransDtlsPDF(object[] inValues, System.AsyncCallback callback, object asyncState) {
             string tcClientFile = ((string)(inValues[0]));
-            WELVAVEX.Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss = ((WELVAVEX.Model.NotionalPrfLossFilterCriteria)(inValues[1]));
+            Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss = ((Model.NotionalPrfLossFilterCriteria)(inValues[1]));
             return this.BegingetClientTransDtlsPDF(tcClientFile, objNotionalProfitLoss, callback, asyncState);
         }
 
@@ -213,11 +213,11 @@ namespace FenraTo.ReportProgressDuplexProxy {
             }
         }
 
-        public void getClientTransDtlsPDFAsync(string tcClientFile, WELVAVEX.Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) {
+        public void getClientTransDtlsPDFAsync(string tcClientFile, Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) {
             this.getClientTransDtlsPDFAsync(tcClientFile, objNotionalProfitLoss, null);
         }
 
-        public void getClientTransDtlsPDFAsync(string tcClientFile, WELVAVEX.Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
+        public void getClientTransDtlsPDFAsync(string tcClientFile, Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
             if ((this.onBegingetClientTransDtlsPDFDelegate == null)) {
                 this.onBegingetClientTransDtlsPDFDelegate = new System.ServiceModel.ClientBase<IReportProgressService>.BeginOperationDelegate(this.OnBegingetClientTransDtlsPDF);
             }
@@ -232,12 +232,12 @@ namespace FenraTo.ReportProgressDuplexProxy {
                         objNotionalProfitLoss,}, this.onEndgetClientTransDtlsPDFDelegate, this.ongetClientTransDtlsPDFCompletedDelegate, userState);
         }
 
-        public void getNotionalProfitLossPDF(string tcClientFile, WELVAVEX.Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) {
+        public void getNotionalProfitLossPDF(string tcClientFile, Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) {
             base.Channel.getNotionalProfitLossPDF(tcClientFile, objNotionalProfitLoss);
         }
 
         [System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced)]
-        public System.IAsyncResult BegingetNotionalProfitLossPDF(string tcClientFile, WELVAVEX.Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, System.AsyncCallback callback, object asyncState) {
+        public System.IAsyncResult BegingetNotionalProfitLossPDF(string tcClientFile, Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, System.AsyncCallback callback, object asyncState) {
             return base.Channel.BegingetNotionalProfitLossPDF(tcClientFile, objNotionalProfitLoss, callback, asyncState);
         }
 
@@ -248,7 +248,7 @@ namespace FenraTo.ReportProgressDuplexProxy {
 
         private System.IAsyncResult OnBegingetNotionalProfitLossPDF(object[] inValues, System.AsyncCallback callback, object asyncState) {
             string tcClientFile = ((string)(inValues[0]));
-            WELVAVEX.Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss = ((WELVAVEX.Model.NotionalPrfLossFilterCriteria)(inValues[1]));
+            Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss = ((Model.NotionalPrfLossFilterCriteria)(inValues[1]));
             return this.BegingetNotionalProfitLossPDF(tcClientFile, objNotionalProfitLoss, callback, asyncState);
         }
 
@@ -264,11 +264,11 @@ namespace FenraTo.ReportProgressDuplexProxy {
             }
         }
 
-        public void getNotionalProfitLossPDFAsync(string tcClientFile, WELVAVEX.Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) {
+        public void getNotionalProfitLossPDFAsync(string tcClientFile, Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) {
             this.getNotionalProfitLossPDFAsync(tcClientFile, objNotionalProfitLoss, null);
         }
 
-        public void getNotionalProfitLossPDFAsync(string tcClientFile, WELVAVEX.Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
+        public void getNotionalProfitLossPDFAsync(string tcClientFile, Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState) {
             if ((this.onBegingetNotionalProfitLossPDFDelegate == null)) {
                 this.onBegingetNotionalProfitLossPDFDelegate = new System.ServiceModel.ClientBase<IReportProgressService>.BeginOperationDelegate(this.OnBegingetNotionalProfitLossPDF);
             }

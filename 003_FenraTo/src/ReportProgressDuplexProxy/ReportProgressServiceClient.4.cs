@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.ComponentModel;
 using System.ServiceModel;
 
-using Model = LD.Model;
 
 namespace FenraTo.ReportProgressDuplexProxy
 {

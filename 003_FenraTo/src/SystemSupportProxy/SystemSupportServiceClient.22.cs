@@ -15,7 +15,7 @@ namespace FenraTo.SystemSupportProxy {
             Task.Factory.StartNew(() => {
                 FenraTo.SystemSupportProxy.SystemSupportService _proxy = null;
                 System.Exception _Exception = null;
-                FenraTo.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try{
                     // TwoTier runs the business layer in process with the current user. Otherwise
                     // the call goes through a new WCF client from ServiceFactory. Both paths yield
@@ -80,7 +80,7 @@ namespace FenraTo.SystemSupportProxy {
             Task.Factory.StartNew(() => {
                 FenraTo.SystemSupportProxy.SystemSupportService _proxy = null;
                 System.Exception _Exception = null;
-                FenraTo.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try{
                     if (TwoTier){
                         var _bllObj = new FenraTo.BLL.bllAppWebConfig(CurrentUserObj);
@@ -108,7 +108,7 @@ namespace FenraTo.SystemSupportProxy {
             Task.Factory.StartNew(() => {
                 FenraTo.SystemSupportProxy.SystemSupportService _proxy = null;
                 System.Exception _Exception = null;
-                FenraTo.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 try{
                     if (TwoTier){
                         var _bllObj = new FenraTo.BLL.bllAppWebConfig(CurrentUserObj);

@@ -7,10 +7,10 @@ namespace FenraTo.UtilityServiceProxy {
     public interface UtilityService {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/SEBIMTFposition", ReplyAction="urn:UtilityService/SEBIMTFpositionResponse")]
-        Model.clsZipFile SEBIMTFposition(out FenraTo.UtilityServiceProxy.Model.clsZipFile vSingleFile, Model.FTPositionExportParam vParam);
+        Model.clsZipFile SEBIMTFposition(out Model.clsZipFile vSingleFile, Model.FTPositionExportParam vParam);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/Ftderivativesposition", ReplyAction="urn:UtilityService/FtderivativespositionResponse")]
-        Model.clsZipFile Ftderivativesposition(out FenraTo.UtilityServiceProxy.Model.clsZipFile vSingleFile, Model.FTPositionExportParam vParam);
+        Model.clsZipFile Ftderivativesposition(out Model.clsZipFile vSingleFile, Model.FTPositionExportParam vParam);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getExchangeDetails", ReplyAction="urn:UtilityService/getExchangeDetailsResponse")]
         Model.clsZipFile getExchangeDetails(string tcOptionType);
@@ -32,11 +32,11 @@ namespace FenraTo.UtilityServiceProxy {
 
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/SaveLienGridValue", ReplyAction="urn:UtilityService/SaveLienGridValueResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/SaveLienGridValueStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        void SaveLienGridValue(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.LienPayinPayoutSC> loParam);
+        void SaveLienGridValue(System.Collections.Generic.List<Model.LienPayinPayoutSC> loParam);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/Asianlien", ReplyAction="urn:UtilityService/AsianlienResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/AsianlienStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile Asianlien(out System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.ListContainer> mRecPayContainer, out string tcDebitfile, out string tcCreditfile, string tcClientcode, System.DateTime tdFinancestartdate, System.DateTime tdFinanceenddate, System.DateTime tdProjstartdate, System.DateTime tdProjenddate, System.DateTime tdProj1startdate, System.DateTime tdProj1enddate, int tnEntirecompanies, int tnIgnorecredit, string tcBankcode, string tcFilepath, string tcBankformat, System.DateTime tdTodaydate, string tcPayseries, string tcExchangecode, string tcPaymentline1, string tcPaymentline2, string tcPaymentline3, string tcPaymentline4, System.DateTime tdVoucherdate, string tcCashbankcode, string tcTransferbankacctno, string tcReceiptline1, string tcReceiptline2, string tcReceiptline3, string tcReceiptline4, string tcCompanybankacctno, string tcLoginname, string tcLoginpassword, string tcServername, string tcDatabasename, string tcRecseries, string tcLienfile, string tcBankBranchcode, int tnIgnoremarginac, string tcFirmFilter, string tcIpaddress, string tcPortnumber, int tnLientodebit, bool tlISO8583, string tcMarkLienFile, bool lbBob, bool lbCanara, int tnPurpose, int tnPickupentirelien);
+        Model.clsZipFile Asianlien(out System.Collections.Generic.List<Model.ListContainer> mRecPayContainer, out string tcDebitfile, out string tcCreditfile, string tcClientcode, System.DateTime tdFinancestartdate, System.DateTime tdFinanceenddate, System.DateTime tdProjstartdate, System.DateTime tdProjenddate, System.DateTime tdProj1startdate, System.DateTime tdProj1enddate, int tnEntirecompanies, int tnIgnorecredit, string tcBankcode, string tcFilepath, string tcBankformat, System.DateTime tdTodaydate, string tcPayseries, string tcExchangecode, string tcPaymentline1, string tcPaymentline2, string tcPaymentline3, string tcPaymentline4, System.DateTime tdVoucherdate, string tcCashbankcode, string tcTransferbankacctno, string tcReceiptline1, string tcReceiptline2, string tcReceiptline3, string tcReceiptline4, string tcCompanybankacctno, string tcLoginname, string tcLoginpassword, string tcServername, string tcDatabasename, string tcRecseries, string tcLienfile, string tcBankBranchcode, int tnIgnoremarginac, string tcFirmFilter, string tcIpaddress, string tcPortnumber, int tnLientodebit, bool tlISO8583, string tcMarkLienFile, bool lbBob, bool lbCanara, int tnPurpose, int tnPickupentirelien);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/Hrrtlien", ReplyAction="urn:UtilityService/HrrtlienResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/HrrtlienStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -46,7 +46,7 @@ namespace FenraTo.UtilityServiceProxy {
         Model.clsZipFile getDeletDayData(string Firmnumber, string tcFormoption, System.DateTime tdStartdate, System.DateTime tdEnddate);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/ExProcDelDayData", ReplyAction="urn:UtilityService/ExProcDelDayDataResponse")]
-        System.Collections.Generic.List<Model.tblDeleteDay> ExProcDelDayData(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.tblDeleteDay> vDelDemaEntyExParm, System.DateTime tdStartDate, string TerminalNo, string TranType);
+        System.Collections.Generic.List<Model.tblDeleteDay> ExProcDelDayData(System.Collections.Generic.List<Model.tblDeleteDay> vDelDemaEntyExParm, System.DateTime tdStartDate, string TerminalNo, string TranType);
 
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getDelDematDetail", ReplyAction="urn:UtilityService/getDelDematDetailResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getDelDematDetailStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -58,7 +58,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/ExProcDelDemEntry", ReplyAction="urn:UtilityService/ExProcDelDemEntryResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/ExProcDelDemEntryStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        string ExProcDelDemEntry(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.getSettlementMaster> _listselected, string tctransaction, System.DateTime tdTransactionDate);
+        string ExProcDelDemEntry(System.Collections.Generic.List<Model.getSettlementMaster> _listselected, string tctransaction, System.DateTime tdTransactionDate);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getFtOdinMarginDetails", ReplyAction="urn:UtilityService/getFtOdinMarginDetailsResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getFtOdinMarginDetailsStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -70,7 +70,7 @@ namespace FenraTo.UtilityServiceProxy {
 
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getOdinGridData", ReplyAction="urn:UtilityService/getOdinGridDataResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getOdinGridDataStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.clsZipFile> getOdinGridData(System.Collections.Generic.List<string> fileName);
+        System.Collections.Generic.List<Model.clsZipFile> getOdinGridData(System.Collections.Generic.List<string> fileName);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getExchDPC9", ReplyAction="urn:UtilityService/getExchDPC9Response")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getExchDPC9StringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -82,7 +82,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/Getdpc9file", ReplyAction="urn:UtilityService/Getdpc9fileResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/Getdpc9fileStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile Getdpc9file(out string tcdpc9file, out FenraTo.UtilityServiceProxy.Model.clsZipFile vFileDetail, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.Dpc9fileconvert> mlistdpc9);
+        Model.clsZipFile Getdpc9file(out string tcdpc9file, out Model.clsZipFile vFileDetail, System.Collections.Generic.List<Model.Dpc9fileconvert> mlistdpc9);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/GetExchBooktype", ReplyAction="urn:UtilityService/GetExchBooktypeResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/GetExchBooktypeStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -118,7 +118,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/ImportFinacleresponce", ReplyAction="urn:UtilityService/ImportFinacleresponceResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/ImportFinacleresponceStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile ImportFinacleresponce(out FenraTo.UtilityServiceProxy.Model.clsZipFile tcFailurefilename, string tcDebitfile, string tcCreditfile, string tcRecSeriescode, string tcPayseriescode, string tcExchange);
+        Model.clsZipFile ImportFinacleresponce(out Model.clsZipFile tcFailurefilename, string tcDebitfile, string tcCreditfile, string tcRecSeriescode, string tcPayseriescode, string tcExchange);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/InsertFinacleresimprecord", ReplyAction="urn:UtilityService/InsertFinacleresimprecordResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/InsertFinacleresimprecordStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -170,11 +170,11 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/GenerateContract", ReplyAction="urn:UtilityService/GenerateContractResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/GenerateContractStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile GenerateContract(out System.Collections.Generic.List<string> VFilePaths, out string vXmlFilePath, out string datPath, out string VOpenPosFile, out string VFinanceBalFile, System.DateTime startDate, System.DateTime endDate, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.getSettlementMaster> lstFinalSettle, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.ContractFileGenerationSc> lstFinalClient, int tnIgnoreinstitution, int tnIgnoresubbroker, int tnPrintbouncedcontract, int tnOnlyfailures, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcDigitalprovider, string tcreportLoc, int tnOnlyEConfirm, string ReportLocation, int tnAnglselection, int tnGSTContract, int tnEnableclearcorp);
+        Model.clsZipFile GenerateContract(out System.Collections.Generic.List<string> VFilePaths, out string vXmlFilePath, out string datPath, out string VOpenPosFile, out string VFinanceBalFile, System.DateTime startDate, System.DateTime endDate, System.Collections.Generic.List<Model.getSettlementMaster> lstFinalSettle, System.Collections.Generic.List<Model.ContractFileGenerationSc> lstFinalClient, int tnIgnoreinstitution, int tnIgnoresubbroker, int tnPrintbouncedcontract, int tnOnlyfailures, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcDigitalprovider, string tcreportLoc, int tnOnlyEConfirm, string ReportLocation, int tnAnglselection, int tnGSTContract, int tnEnableclearcorp);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/derivativescontractPDF", ReplyAction="urn:UtilityService/derivativescontractPDFResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/derivativescontractPDFStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile derivativescontractPDF(out System.Collections.Generic.List<string> vXmlFileName, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.getSettlementMaster> lstFinalClient, string tcClientfilter, int tnPrintbouncedcontract, int tnOnlyfailures, int tnAnglselection, bool tlContbillcombine, string tcScripfilter, int tnSortorder, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcCliinstfilter, string tcStartClientCode, string tcEndClientCode);
+        Model.clsZipFile derivativescontractPDF(out System.Collections.Generic.List<string> vXmlFileName, System.Collections.Generic.List<Model.getSettlementMaster> lstFinalClient, string tcClientfilter, int tnPrintbouncedcontract, int tnOnlyfailures, int tnAnglselection, bool tlContbillcombine, string tcScripfilter, int tnSortorder, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcCliinstfilter, string tcStartClientCode, string tcEndClientCode);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/GetCommodity", ReplyAction="urn:UtilityService/GetCommodityResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/GetCommodityStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -182,7 +182,7 @@ namespace FenraTo.UtilityServiceProxy {
 
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getDerSett", ReplyAction="urn:UtilityService/getDerSettResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getDerSettStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile getDerSett(System.DateTime startDate, System.DateTime endDate, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.getSettlementMaster> lstFinalSettle);
+        Model.clsZipFile getDerSett(System.DateTime startDate, System.DateTime endDate, System.Collections.Generic.List<Model.getSettlementMaster> lstFinalSettle);
 
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/GetDateRange", ReplyAction="urn:UtilityService/GetDateRangeResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/GetDateRangeStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -214,7 +214,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/SaveChequeSetup", ReplyAction="urn:UtilityService/SaveChequeSetupResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/SaveChequeSetupStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        string SaveChequeSetup(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintChequeSetupSC> lst, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintChequeSetupSC> lstBank, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintChequeSetupSC> lstBranch, bool isGlobalSetting);
+        string SaveChequeSetup(System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lst, System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lstBank, System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lstBranch, bool isGlobalSetting);
 
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getChequeSetup", ReplyAction="urn:UtilityService/getChequeSetupResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getChequeSetupStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -242,15 +242,15 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/SaveCommonContractSetup", ReplyAction="urn:UtilityService/SaveCommonContractSetupResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/SaveCommonContractSetupStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        string SaveCommonContractSetup(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedCommonContractSC> lst, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedCommonContractSC> lstExch, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedCommonContractSC> lstBranch, bool isMergeContractSetting);
+        string SaveCommonContractSetup(System.Collections.Generic.List<Model.PrePrintedCommonContractSC> lst, System.Collections.Generic.List<Model.PrePrintedCommonContractSC> lstExch, System.Collections.Generic.List<Model.PrePrintedCommonContractSC> lstBranch, bool isMergeContractSetting);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/SaveCommonContractNSDEXSetup", ReplyAction="urn:UtilityService/SaveCommonContractNSDEXSetupResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/SaveCommonContractNSDEXSetupStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        string SaveCommonContractNSDEXSetup(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedCommonContractNCDEXSC> lst, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedCommonContractNCDEXSC> lstExch, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedCommonContractNCDEXSC> lstBranch, bool isMergeContractSetting);
+        string SaveCommonContractNSDEXSetup(System.Collections.Generic.List<Model.PrePrintedCommonContractNCDEXSC> lst, System.Collections.Generic.List<Model.PrePrintedCommonContractNCDEXSC> lstExch, System.Collections.Generic.List<Model.PrePrintedCommonContractNCDEXSC> lstBranch, bool isMergeContractSetting);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/SaveCommonContractCALTATRA", ReplyAction="urn:UtilityService/SaveCommonContractCALTATRAResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/SaveCommonContractCALTATRAStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        string SaveCommonContractCALTATRA(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedCommonContractMCXSC> lst, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedCommonContractMCXSC> lstExch, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedCommonContractMCXSC> lstBranch, bool isMergeContractSetting);
+        string SaveCommonContractCALTATRA(System.Collections.Generic.List<Model.PrePrintedCommonContractMCXSC> lst, System.Collections.Generic.List<Model.PrePrintedCommonContractMCXSC> lstExch, System.Collections.Generic.List<Model.PrePrintedCommonContractMCXSC> lstBranch, bool isMergeContractSetting);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getBranchCodeNSDX", ReplyAction="urn:UtilityService/getBranchCodeNSDXResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getBranchCodeNSDXStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -270,15 +270,15 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/SaveBillSetup", ReplyAction="urn:UtilityService/SaveBillSetupResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/SaveBillSetupStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        string SaveBillSetup(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedBillSetupSC> lst, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedBillSetupSC> lstExch, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedBillSetupSC> lstBranch, bool isGlobalSetting);
+        string SaveBillSetup(System.Collections.Generic.List<Model.PrePrintedBillSetupSC> lst, System.Collections.Generic.List<Model.PrePrintedBillSetupSC> lstExch, System.Collections.Generic.List<Model.PrePrintedBillSetupSC> lstBranch, bool isGlobalSetting);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/SaveBillSetupCash", ReplyAction="urn:UtilityService/SaveBillSetupCashResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/SaveBillSetupCashStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        string SaveBillSetupCash(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedBillSetupCashSC> lst, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedBillSetupCashSC> lstExch, System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.PrePrintedBillSetupCashSC> lstBranch, bool isGlobalSetting);
+        string SaveBillSetupCash(System.Collections.Generic.List<Model.PrePrintedBillSetupCashSC> lst, System.Collections.Generic.List<Model.PrePrintedBillSetupCashSC> lstExch, System.Collections.Generic.List<Model.PrePrintedBillSetupCashSC> lstBranch, bool isGlobalSetting);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/TransferNseBooktype", ReplyAction="urn:UtilityService/TransferNseBooktypeResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/TransferNseBooktypeStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        string TransferNseBooktype(out System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.BookTypeTransfer> lstBSEScripDet, string tcFilename, string tcExch, string tcExchOperation, int tnCorporateaction, string OptionName, string tcBooktype, System.DateTime dtTrans, string tcSegment);
+        string TransferNseBooktype(out System.Collections.Generic.List<Model.BookTypeTransfer> lstBSEScripDet, string tcFilename, string tcExch, string tcExchOperation, int tnCorporateaction, string OptionName, string tcBooktype, System.DateTime dtTrans, string tcSegment);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/BSENseScripcreation", ReplyAction="urn:UtilityService/BSENseScripcreationResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/BSENseScripcreationStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -302,7 +302,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getPortfolioexport", ReplyAction="urn:UtilityService/getPortfolioexportResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getPortfolioexportStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile getPortfolioexport(out FenraTo.UtilityServiceProxy.Model.clsZipFile _FileExport, System.DateTime tdStartDate, System.DateTime tdEndDate, string tcClientFilter, string tcSegment, int tnAngleSelection, bool ShowDataGrid, int tnEntireProduct, string tcProduct, int tnTerminalExport, int tnOnlynbfc, int tnEntirebranch, string tcBranchfilter);
+        Model.clsZipFile getPortfolioexport(out Model.clsZipFile _FileExport, System.DateTime tdStartDate, System.DateTime tdEndDate, string tcClientFilter, string tcSegment, int tnAngleSelection, bool ShowDataGrid, int tnEntireProduct, string tcProduct, int tnTerminalExport, int tnOnlynbfc, int tnEntirebranch, string tcBranchfilter);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getMilesClientListTable", ReplyAction="urn:UtilityService/getMilesClientListTableResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getMilesClientListTableStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -326,7 +326,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/CompanyIssueDetails", ReplyAction="urn:UtilityService/CompanyIssueDetailsResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/CompanyIssueDetailsStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile CompanyIssueDetails(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.ScripIssueSizeSC> lstCompIssueDet, string tcExchangeCode, string tcMainfilename, long lnFilesize);
+        Model.clsZipFile CompanyIssueDetails(System.Collections.Generic.List<Model.ScripIssueSizeSC> lstCompIssueDet, string tcExchangeCode, string tcMainfilename, long lnFilesize);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/companyIssueSizeforNSE", ReplyAction="urn:UtilityService/companyIssueSizeforNSEResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/companyIssueSizeforNSEStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -358,7 +358,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/SaveRakshakDetails", ReplyAction="urn:UtilityService/SaveRakshakDetailsResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/SaveRakshakDetailsStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile SaveRakshakDetails(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.RakshakActSC> lstRakshak);
+        Model.clsZipFile SaveRakshakDetails(System.Collections.Generic.List<Model.RakshakActSC> lstRakshak);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/GetObreTroLienDetails", ReplyAction="urn:UtilityService/GetObreTroLienDetailsResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/GetObreTroLienDetailsStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -426,7 +426,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/ExpDelDetails", ReplyAction="urn:UtilityService/ExpDelDetailsResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/ExpDelDetailsStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile ExpDelDetails(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.ExchSpanMarginSC> lstExch, string OptionName, System.DateTime tdStartdate, System.DateTime tdEnddate);
+        Model.clsZipFile ExpDelDetails(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName, System.DateTime tdStartdate, System.DateTime tdEnddate);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/ExportClientAsianFiles", ReplyAction="urn:UtilityService/ExportClientAsianFilesResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/ExportClientAsianFilesStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -434,7 +434,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getBTSTDetails", ReplyAction="urn:UtilityService/getBTSTDetailsResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getBTSTDetailsStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.clsZipFile> getBTSTDetails(Model.ClientDealerMappingParamSC mMappingParamSC);
+        System.Collections.Generic.List<Model.clsZipFile> getBTSTDetails(Model.ClientDealerMappingParamSC mMappingParamSC);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/GetFTDealerMasters", ReplyAction="urn:UtilityService/GetFTDealerMastersResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/GetFTDealerMastersStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -466,7 +466,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/SaveUnRegiSubBrok", ReplyAction="urn:UtilityService/SaveUnRegiSubBrokResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/SaveUnRegiSubBrokStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile SaveUnRegiSubBrok(out string tcOutputfile, out FenraTo.UtilityServiceProxy.Model.clsZipFile SaveFile, System.DateTime tdStartdate, System.DateTime tdEndDate, int tnDatasessionid, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcOffsetaccount, int tnProductcode, string tcProducttype, string tcBackend, string tcXmlFilename);
+        Model.clsZipFile SaveUnRegiSubBrok(out string tcOutputfile, out Model.clsZipFile SaveFile, System.DateTime tdStartdate, System.DateTime tdEndDate, int tnDatasessionid, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcOffsetaccount, int tnProductcode, string tcProducttype, string tcBackend, string tcXmlFilename);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/GetDetailsforBankRecFile", ReplyAction="urn:UtilityService/GetDetailsforBankRecFileResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/GetDetailsforBankRecFileStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -478,7 +478,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/GetManualSpanJVDet", ReplyAction="urn:UtilityService/GetManualSpanJVDetResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/GetManualSpanJVDetStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile GetManualSpanJVDet(System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.getExchangemaster> lstExchange, System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, string tcSeriescode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcSpecialjv, string tcOffsetaccount, int tnOnlyothershort);
+        Model.clsZipFile GetManualSpanJVDet(System.Collections.Generic.List<Model.getExchangemaster> lstExchange, System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName, string tcSeriescode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcSpecialjv, string tcOffsetaccount, int tnOnlyothershort);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/GetClientPldgeDetails", ReplyAction="urn:UtilityService/GetClientPldgeDetailsResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/GetClientPldgeDetailsStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -486,7 +486,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/ExportExcPledgeScrip", ReplyAction="urn:UtilityService/ExportExcPledgeScripResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/ExportExcPledgeScripStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile ExportExcPledgeScrip(System.DateTime tdTransactiondate, string tcXmlFile, string tcExchangecode, string tcOperation, out FenraTo.UtilityServiceProxy.Model.clsZipFile vFileDetail);
+        Model.clsZipFile ExportExcPledgeScrip(System.DateTime tdTransactiondate, string tcXmlFile, string tcExchangecode, string tcOperation, out Model.clsZipFile vFileDetail);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getSeriesMaster", ReplyAction="urn:UtilityService/getSeriesMasterResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getSeriesMasterStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -510,7 +510,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/GetBankReceiptData", ReplyAction="urn:UtilityService/GetBankReceiptDataResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/GetBankReceiptDataStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile GetBankReceiptData(out string tcFiletoimport, out FenraTo.UtilityServiceProxy.Model.clsZipFile loReversalfile, string tcFileName, int tnAngleselection, FenraTo.UtilityServiceProxy.Model.BankRecFileSC obj);
+        Model.clsZipFile GetBankReceiptData(out string tcFiletoimport, out Model.clsZipFile loReversalfile, string tcFileName, int tnAngleselection, Model.BankRecFileSC obj);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/getReceiptEntryMovement", ReplyAction="urn:UtilityService/getReceiptEntryMovementResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/getReceiptEntryMovementStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -522,7 +522,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/FTMobileTrading", ReplyAction="urn:UtilityService/FTMobileTradingResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/FTMobileTradingStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile FTMobileTrading(out FenraTo.UtilityServiceProxy.Model.clsZipFile lozip, Model.FTMobileTrading _Ftmobiletrading, string tcFirmfilter, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcVersioncontrol, int tnConverttoonline, int tnOnlymodified);
+        Model.clsZipFile FTMobileTrading(out Model.clsZipFile lozip, Model.FTMobileTrading _Ftmobiletrading, string tcFirmfilter, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcVersioncontrol, int tnConverttoonline, int tnOnlymodified);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/ipofileexp", ReplyAction="urn:UtilityService/ipofileexpResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/ipofileexpStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -542,7 +542,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/dealer2fapsw", ReplyAction="urn:UtilityService/dealer2fapswResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/dealer2fapswStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        Model.clsZipFile dealer2fapsw(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlyactiveclient, out FenraTo.UtilityServiceProxy.Model.clsZipFile tcdealerfile, string tcVersionnumber, bool tlOmnesysfile, string tcfilename);
+        Model.clsZipFile dealer2fapsw(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlyactiveclient, out Model.clsZipFile tcdealerfile, string tcVersionnumber, bool tlOmnesysfile, string tcfilename);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/updatepaymententries", ReplyAction="urn:UtilityService/updatepaymententriesResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/updatepaymententriesStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
@@ -554,7 +554,7 @@ namespace FenraTo.UtilityServiceProxy {
 
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/Offlinenettoonline", ReplyAction="urn:ImportService/OfflinenettoonlineResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/OfflinenettoonlineStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
-        System.Collections.Generic.List<FenraTo.UtilityServiceProxy.Model.clsZipFile> Offlinenettoonline(out FenraTo.UtilityServiceProxy.Model.clsZipFile lozip, Model.FTMobileTrading _Ftmobiletrading, string tcFirmfilter, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcVersioncontrol, int tnConverttoonline, int tnOnlymodified, int tcTempid, string tcFilename, int tcTempid2, int tcTempid3);
+        System.Collections.Generic.List<Model.clsZipFile> Offlinenettoonline(out Model.clsZipFile lozip, Model.FTMobileTrading _Ftmobiletrading, string tcFirmfilter, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcVersioncontrol, int tnConverttoonline, int tnOnlymodified, int tcTempid, string tcFilename, int tcTempid2, int tcTempid3);
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:UtilityService/importSegregationalloresponse", ReplyAction="urn:UtilityService/importSegregationalloresponseResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:UtilityService/importSegregationalloresponseStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]

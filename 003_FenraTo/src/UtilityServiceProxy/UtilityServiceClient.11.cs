@@ -19,9 +19,9 @@ namespace FenraTo.UtilityServiceProxy {
             .Factory
             .StartNew(() => {
                 System.Exception error = null;
-                LD.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 string tcdpc9file = string.Empty;
-                LD.Model.clsZipFile vFileDetail = null;
+                Model.clsZipFile vFileDetail = null;
 
                 try {
                     if (TwoTier) {
@@ -51,7 +51,7 @@ namespace FenraTo.UtilityServiceProxy {
             .Factory
             .StartNew(() => {
                 System.Exception error = null;
-                LD.Model.clsZipFile mResult = null;
+                Model.clsZipFile mResult = null;
                 var tcExportPaths = string.Empty;
                 try {
                     if (TwoTier) {

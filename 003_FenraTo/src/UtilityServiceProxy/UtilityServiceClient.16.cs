@@ -2,7 +2,7 @@ using System.ServiceModel;
 using System.Security.Permissions;
 using Model;
 using System.Collections.Generic;
-using WELVAVEX.Model;
+using Model;
 namespace FenraTo.UtilityServiceProxy {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     [System.Diagnostics.DebuggerStepThroughAttribute()]

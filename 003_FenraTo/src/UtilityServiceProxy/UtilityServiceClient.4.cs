@@ -1,6 +1,6 @@
 using System;
 using System.ServiceModel;
-using FenraTo.Model;
+using Model;
 using TalteTra;
 using DevExpress.Printing;
 using DevExpress.Xpf.Printing;

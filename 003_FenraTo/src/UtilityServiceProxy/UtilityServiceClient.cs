@@ -157,7 +157,7 @@ namespace FenraTo.UtilityServiceProxy {
         
         private bool TwoTier = ((App)System.Windows.Application.Current).TwoTier;
         
-        private DataObjects.Model.modUser CurrentUserObj = new DataObjects.Model.modUser() {
+        private Model.modUser CurrentUserObj = new Model.modUser() {
             UserName = ((App)System.Windows.Application.Current).gcUserid,
             DataString = ((App)System.Windows.Application.Current).gcDataString,
             Password = ((App)System.Windows.Application.Current).gcUserPass,
@@ -192,123 +192,123 @@ namespace FenraTo.UtilityServiceProxy {
                 base(binding, remoteAddress) {
         }
         
-        public DataObjects.Model.clsZipFile SEBIMTFposition(out DataObjects.Model.clsZipFile vSingleFile, DataServices.Model.FTPositionExportParam vParam) {
+        public Model.clsZipFile SEBIMTFposition(out Model.clsZipFile vSingleFile, Model.FTPositionExportParam vParam) {
             return base.Channel.SEBIMTFposition(out vSingleFile, vParam);
         }
         
-        public DataObjects.Model.clsZipFile Ftderivativesposition(out DataObjects.Model.clsZipFile vSingleFile, DataServices.Model.FTPositionExportParam vParam) {
+        public Model.clsZipFile Ftderivativesposition(out Model.clsZipFile vSingleFile, Model.FTPositionExportParam vParam) {
             return base.Channel.Ftderivativesposition(out vSingleFile, vParam);
         }
         
-        public DataObjects.Model.clsZipFile getExchangeDetails(string tcOptionType) {
+        public Model.clsZipFile getExchangeDetails(string tcOptionType) {
             return base.Channel.getExchangeDetails(tcOptionType);
         }
         
-        public DataObjects.Model.clsZipFile getClientMasterExportGridData(string fileName) {
+        public Model.clsZipFile getClientMasterExportGridData(string fileName) {
             return base.Channel.getClientMasterExportGridData(fileName);
         }
         
-        public DataObjects.Model.clsZipFile Clientexport(out string zipFileName, DataServices.Model.ClientExportParam vParam) {
+        public Model.clsZipFile Clientexport(out string zipFileName, Model.ClientExportParam vParam) {
             return base.Channel.Clientexport(out zipFileName, vParam);
         }
         
-        public DataObjects.Model.clsZipFile getFirmMaster() {
+        public Model.clsZipFile getFirmMaster() {
             return base.Channel.getFirmMaster();
         }
         
-        public DataObjects.Model.clsZipFile LienPayinPayoutDetails(out string NextTrdDate) {
+        public Model.clsZipFile LienPayinPayoutDetails(out string NextTrdDate) {
             return base.Channel.LienPayinPayoutDetails(out NextTrdDate);
         }
         
-        public void SaveLienGridValue(System.Collections.Generic.List<DataObjects.Model.UtilitySC.LienPayinPayoutSC> loParam) {
+        public void SaveLienGridValue(System.Collections.Generic.List<Model.UtilitySC.LienPayinPayoutSC> loParam) {
             base.Channel.SaveLienGridValue(loParam);
         }
         
-        public DataObjects.Model.clsZipFile Asianlien(out System.Collections.Generic.List<LDAddon.bll.SG.ListContainer> mRecPayContainer, out string tcDebitfile, out string tcCreditfile, string tcClientcode, System.DateTime tdFinancestartdate, System.DateTime tdFinanceenddate, System.DateTime tdProjstartdate, System.DateTime tdProjenddate, System.DateTime tdProj1startdate, System.DateTime tdProj1enddate, int tnEntirecompanies, int tnIgnorecredit, string tcBankcode, string tcFilepath, string tcBankformat, System.DateTime tdTodaydate, string tcPayseries, string tcExchangecode, string tcPaymentline1, string tcPaymentline2, string tcPaymentline3, string tcPaymentline4, System.DateTime tdVoucherdate, string tcCashbankcode, string tcTransferbankacctno, string tcReceiptline1, string tcReceiptline2, string tcReceiptline3, string tcReceiptline4, string tcCompanybankacctno, string tcLoginname, string tcLoginpassword, string tcServername, string tcDatabasename, string tcRecseries, string tcLienfile, string tcBankBranchcode, int tnIgnoremarginac, string tcFirmFilter, string tcIpaddress, string tcPortnumber, int tnLientodebit, bool tlISO8583, string tcMarkLienFile, bool lbBob, bool lbCanara, int tnPurpose, int tnPickupentirelien) {
+        public Model.clsZipFile Asianlien(out System.Collections.Generic.List<LDAddon.bll.SG.ListContainer> mRecPayContainer, out string tcDebitfile, out string tcCreditfile, string tcClientcode, System.DateTime tdFinancestartdate, System.DateTime tdFinanceenddate, System.DateTime tdProjstartdate, System.DateTime tdProjenddate, System.DateTime tdProj1startdate, System.DateTime tdProj1enddate, int tnEntirecompanies, int tnIgnorecredit, string tcBankcode, string tcFilepath, string tcBankformat, System.DateTime tdTodaydate, string tcPayseries, string tcExchangecode, string tcPaymentline1, string tcPaymentline2, string tcPaymentline3, string tcPaymentline4, System.DateTime tdVoucherdate, string tcCashbankcode, string tcTransferbankacctno, string tcReceiptline1, string tcReceiptline2, string tcReceiptline3, string tcReceiptline4, string tcCompanybankacctno, string tcLoginname, string tcLoginpassword, string tcServername, string tcDatabasename, string tcRecseries, string tcLienfile, string tcBankBranchcode, int tnIgnoremarginac, string tcFirmFilter, string tcIpaddress, string tcPortnumber, int tnLientodebit, bool tlISO8583, string tcMarkLienFile, bool lbBob, bool lbCanara, int tnPurpose, int tnPickupentirelien) {
             return base.Channel.Asianlien(out mRecPayContainer, out tcDebitfile, out tcCreditfile, tcClientcode, tdFinancestartdate, tdFinanceenddate, tdProjstartdate, tdProjenddate, tdProj1startdate, tdProj1enddate, tnEntirecompanies, tnIgnorecredit, tcBankcode, tcFilepath, tcBankformat, tdTodaydate, tcPayseries, tcExchangecode, tcPaymentline1, tcPaymentline2, tcPaymentline3, tcPaymentline4, tdVoucherdate, tcCashbankcode, tcTransferbankacctno, tcReceiptline1, tcReceiptline2, tcReceiptline3, tcReceiptline4, tcCompanybankacctno, tcLoginname, tcLoginpassword, tcServername, tcDatabasename, tcRecseries, tcLienfile, tcBankBranchcode, tnIgnoremarginac, tcFirmFilter, tcIpaddress, tcPortnumber, tnLientodebit, tlISO8583, tcMarkLienFile, lbBob, lbCanara, tnPurpose, tnPickupentirelien);
         }
         
-        public DataObjects.Model.clsZipFile Hrrtlien(string tcSegmenttype, System.DateTime tdFinancedate, System.DateTime tdTodaydate, string tcExchangecode, System.DateTime tdVoucherdate, string tcCashbankcode, string tcReceiptline1, string tcReceiptline2, string tcReceiptline3, string tcReceiptline4, string tcRecseries, int tnLientodebit, System.DateTime tdFinanceplusonedate, int tnPurpose) {
+        public Model.clsZipFile Hrrtlien(string tcSegmenttype, System.DateTime tdFinancedate, System.DateTime tdTodaydate, string tcExchangecode, System.DateTime tdVoucherdate, string tcCashbankcode, string tcReceiptline1, string tcReceiptline2, string tcReceiptline3, string tcReceiptline4, string tcRecseries, int tnLientodebit, System.DateTime tdFinanceplusonedate, int tnPurpose) {
             return base.Channel.Hrrtlien(tcSegmenttype, tdFinancedate, tdTodaydate, tcExchangecode, tdVoucherdate, tcCashbankcode, tcReceiptline1, tcReceiptline2, tcReceiptline3, tcReceiptline4, tcRecseries, tnLientodebit, tdFinanceplusonedate, tnPurpose);
         }
         
-        public DataObjects.Model.clsZipFile getDeletDayData(string Firmnumber, string tcFormoption, System.DateTime tdStartdate, System.DateTime tdEnddate) {
+        public Model.clsZipFile getDeletDayData(string Firmnumber, string tcFormoption, System.DateTime tdStartdate, System.DateTime tdEnddate) {
             return base.Channel.getDeletDayData(Firmnumber, tcFormoption, tdStartdate, tdEnddate);
         }
         
-        public System.Collections.Generic.List<DataObjects.Model.tblDeleteDay> ExProcDelDayData(System.Collections.Generic.List<DataObjects.Model.tblDeleteDay> vDelDemaEntyExParm, System.DateTime tdStartDate, string TerminalNo, string TranType) {
+        public System.Collections.Generic.List<Model.tblDeleteDay> ExProcDelDayData(System.Collections.Generic.List<Model.tblDeleteDay> vDelDemaEntyExParm, System.DateTime tdStartDate, string TerminalNo, string TranType) {
             return base.Channel.ExProcDelDayData(vDelDemaEntyExParm, tdStartDate, TerminalNo, TranType);
         }
         
-        public DataObjects.Model.clsZipFile getDelDematDetail(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate) {
+        public Model.clsZipFile getDelDematDetail(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate) {
             return base.Channel.getDelDematDetail(tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate);
         }
         
-        public DataObjects.Model.clsZipFile OpPayDate(string Firmnumber, string exchangecode, string Gcode, string Spinedit, string finansYear) {
+        public Model.clsZipFile OpPayDate(string Firmnumber, string exchangecode, string Gcode, string Spinedit, string finansYear) {
             return base.Channel.OpPayDate(Firmnumber, exchangecode, Gcode, Spinedit, finansYear);
         }
         
-        public string ExProcDelDemEntry(System.Collections.Generic.List<DataObjects.Model.getSettlementMaster> _listselected, string tctransaction, System.DateTime tdTransactionDate) {
+        public string ExProcDelDemEntry(System.Collections.Generic.List<Model.getSettlementMaster> _listselected, string tctransaction, System.DateTime tdTransactionDate) {
             return base.Channel.ExProcDelDemEntry(_listselected, tctransaction, tdTransactionDate);
         }
         
-        public DataObjects.Model.clsZipFile getFtOdinMarginDetails(int ctclSoftware) {
+        public Model.clsZipFile getFtOdinMarginDetails(int ctclSoftware) {
             return base.Channel.getFtOdinMarginDetails(ctclSoftware);
         }
         
-        public DataObjects.Model.clsZipFile getOdinMarginUploadExport(out System.Collections.Generic.List<System.Collections.Generic.List<string>> zipFileNames, string fileName, string loadedForm) {
+        public Model.clsZipFile getOdinMarginUploadExport(out System.Collections.Generic.List<System.Collections.Generic.List<string>> zipFileNames, string fileName, string loadedForm) {
             return base.Channel.getOdinMarginUploadExport(out zipFileNames, fileName, loadedForm);
         }
         
-        public System.Collections.Generic.List<DataObjects.Model.clsZipFile> getOdinGridData(System.Collections.Generic.List<string> fileName) {
+        public System.Collections.Generic.List<Model.clsZipFile> getOdinGridData(System.Collections.Generic.List<string> fileName) {
             return base.Channel.getOdinGridData(fileName);
         }
         
-        public DataObjects.Model.clsZipFile getExchDPC9(System.DateTime tdTransactiondate) {
+        public Model.clsZipFile getExchDPC9(System.DateTime tdTransactiondate) {
             return base.Channel.getExchDPC9(tdTransactiondate);
         }
         
-        public DataObjects.Model.clsZipFile GetDPc9convert(string tcExhange, string tcBooktypecode, int tnSettlement, string tcDp9file, System.DateTime tdStarddt, System.DateTime tdEnddate, string tcBooktype, string tcCDSLBooktype) {
+        public Model.clsZipFile GetDPc9convert(string tcExhange, string tcBooktypecode, int tnSettlement, string tcDp9file, System.DateTime tdStarddt, System.DateTime tdEnddate, string tcBooktype, string tcCDSLBooktype) {
             return base.Channel.GetDPc9convert(tcExhange, tcBooktypecode, tnSettlement, tcDp9file, tdStarddt, tdEnddate, tcBooktype, tcCDSLBooktype);
         }
         
-        public DataObjects.Model.clsZipFile Getdpc9file(out string tcdpc9file, out DataObjects.Model.clsZipFile vFileDetail, System.Collections.Generic.List<DataObjects.Model.Dpc9fileconvert> mlistdpc9) {
+        public Model.clsZipFile Getdpc9file(out string tcdpc9file, out Model.clsZipFile vFileDetail, System.Collections.Generic.List<Model.Dpc9fileconvert> mlistdpc9) {
             return base.Channel.Getdpc9file(out tcdpc9file, out vFileDetail, mlistdpc9);
         }
         
-        public DataObjects.Model.clsZipFile GetExchBooktype() {
+        public Model.clsZipFile GetExchBooktype() {
             return base.Channel.GetExchBooktype();
         }
         
-        public DataObjects.Model.clsZipFile Getsetupparam() {
+        public Model.clsZipFile Getsetupparam() {
             return base.Channel.Getsetupparam();
         }
         
-        public DataObjects.Model.clsZipFile GetMasterDetails() {
+        public Model.clsZipFile GetMasterDetails() {
             return base.Channel.GetMasterDetails();
         }
         
-        public DataObjects.Model.clsZipFile getFTDelMastExport(int tnEntireclients, string tcClientcode, int tnIgnoreInternetclients, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFilepath, string tcFilename, System.DateTime tdTodaydate, int tnExportactiveclients, int tnMapclientacrossdealers, string tcExportdatafor, string tcFirmfilter, int tnCntDealermapping, int tnIgnoreprovider, int tnDealerHomapping, string OptionTyp, int tnOnlyFileexport, string tcVersionnumber, int tnOnlymodified, int tncodefilter) {
+        public Model.clsZipFile getFTDelMastExport(int tnEntireclients, string tcClientcode, int tnIgnoreInternetclients, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFilepath, string tcFilename, System.DateTime tdTodaydate, int tnExportactiveclients, int tnMapclientacrossdealers, string tcExportdatafor, string tcFirmfilter, int tnCntDealermapping, int tnIgnoreprovider, int tnDealerHomapping, string OptionTyp, int tnOnlyFileexport, string tcVersionnumber, int tnOnlymodified, int tncodefilter) {
             return base.Channel.getFTDelMastExport(tnEntireclients, tcClientcode, tnIgnoreInternetclients, tnTimeselection, tdStartdate, tdEnddate, tcFilepath, tcFilename, tdTodaydate, tnExportactiveclients, tnMapclientacrossdealers, tcExportdatafor, tcFirmfilter, tnCntDealermapping, tnIgnoreprovider, tnDealerHomapping, OptionTyp, tnOnlyFileexport, tcVersionnumber, tnOnlymodified, tncodefilter);
         }
         
-        public DataObjects.Model.clsZipFile getRelFTDelMastExport(System.DateTime tdTransactiondate, string tcFilepath, string tcFilename, string tcFirmfilter, int tnSurvFlag, int tnSurvOnoff, string Optiontyp) {
+        public Model.clsZipFile getRelFTDelMastExport(System.DateTime tdTransactiondate, string tcFilepath, string tcFilename, string tcFirmfilter, int tnSurvFlag, int tnSurvOnoff, string Optiontyp) {
             return base.Channel.getRelFTDelMastExport(tdTransactiondate, tcFilepath, tcFilename, tcFirmfilter, tnSurvFlag, tnSurvOnoff, Optiontyp);
         }
         
-        public DataObjects.Model.clsZipFile SelectInvestorSegment() {
+        public Model.clsZipFile SelectInvestorSegment() {
             return base.Channel.SelectInvestorSegment();
         }
         
-        public DataObjects.Model.clsZipFile UpExportToDORLELIO(out string ocResult, out string ocFilename, string InvestorGroup, string Exchange, string Segment, string FromDate, string ToDate) {
+        public Model.clsZipFile UpExportToDORLELIO(out string ocResult, out string ocFilename, string InvestorGroup, string Exchange, string Segment, string FromDate, string ToDate) {
             return base.Channel.UpExportToDORLELIO(out ocResult, out ocFilename, InvestorGroup, Exchange, Segment, FromDate, ToDate);
         }
         
-        public DataObjects.Model.clsZipFile UpExportFinacle(out string ocResult, out string ocFilename1, out string ocFilename2, string Exchange, string TranDate, string ExpTranDate, string tcIgnoreOwnClient, string tcIgnoreExpiry) {
+        public Model.clsZipFile UpExportFinacle(out string ocResult, out string ocFilename1, out string ocFilename2, string Exchange, string TranDate, string ExpTranDate, string tcIgnoreOwnClient, string tcIgnoreExpiry) {
             return base.Channel.UpExportFinacle(out ocResult, out ocFilename1, out ocFilename2, Exchange, TranDate, ExpTranDate, tcIgnoreOwnClient, tcIgnoreExpiry);
         }
         
-        public DataObjects.Model.clsZipFile ImportFinacleresponce(out DataObjects.Model.clsZipFile tcFailurefilename, string tcDebitfile, string tcCreditfile, string tcRecSeriescode, string tcPayseriescode, string tcExchange) {
+        public Model.clsZipFile ImportFinacleresponce(out Model.clsZipFile tcFailurefilename, string tcDebitfile, string tcCreditfile, string tcRecSeriescode, string tcPayseriescode, string tcExchange) {
             return base.Channel.ImportFinacleresponce(out tcFailurefilename, tcDebitfile, tcCreditfile, tcRecSeriescode, tcPayseriescode, tcExchange);
         }
         
@@ -316,7 +316,7 @@ namespace FenraTo.UtilityServiceProxy {
             return base.Channel.InsertFinacleresimprecord(tcFilename, tlInsert);
         }
         
-        public DataObjects.Model.clsZipFile UpGetFinacle(out string ocResult, string Exchange, string TranDate, string ExpTranDate, string tcIgnoreOwnClient, string tcIgnoreExpiry) {
+        public Model.clsZipFile UpGetFinacle(out string ocResult, string Exchange, string TranDate, string ExpTranDate, string tcIgnoreOwnClient, string tcIgnoreExpiry) {
             return base.Channel.UpGetFinacle(out ocResult, Exchange, TranDate, ExpTranDate, tcIgnoreOwnClient, tcIgnoreExpiry);
         }
         
@@ -324,11 +324,11 @@ namespace FenraTo.UtilityServiceProxy {
             return base.Channel.UpdateBorrowedFund(tnBorrowFund, tdTranDate);
         }
         
-        public DataObjects.Model.clsZipFile GetBorrowedFund(System.DateTime tdTranDate) {
+        public Model.clsZipFile GetBorrowedFund(System.DateTime tdTranDate) {
             return base.Channel.GetBorrowedFund(tdTranDate);
         }
         
-        public DataObjects.Model.clsZipFile getBankmaster(out System.Collections.Generic.List<string> RoleButton) {
+        public Model.clsZipFile getBankmaster(out System.Collections.Generic.List<string> RoleButton) {
             return base.Channel.getBankmaster(out RoleButton);
         }
         
@@ -336,11 +336,11 @@ namespace FenraTo.UtilityServiceProxy {
             return base.Channel.DeleteBankReco(tlCMS, FirmNumber, Oowncode, TransactionType, StartDate, EndDate);
         }
         
-        public DataObjects.Model.clsZipFile Productwiseledbal(System.DateTime tdstartdate, System.DateTime tdEnddate, string tcClientcode) {
+        public Model.clsZipFile Productwiseledbal(System.DateTime tdstartdate, System.DateTime tdEnddate, string tcClientcode) {
             return base.Channel.Productwiseledbal(tdstartdate, tdEnddate, tcClientcode);
         }
         
-        public DataObjects.Model.clsZipFile getAgeViolation(out string tcFileName, int tnAgeAbove) {
+        public Model.clsZipFile getAgeViolation(out string tcFileName, int tnAgeAbove) {
             return base.Channel.getAgeViolation(out tcFileName, tnAgeAbove);
         }
         
@@ -348,23 +348,23 @@ namespace FenraTo.UtilityServiceProxy {
             return base.Channel.getSaveAgeViolation(tcFileName);
         }
         
-        public DataObjects.Model.clsZipFile Getcllist() {
+        public Model.clsZipFile Getcllist() {
             return base.Channel.Getcllist();
         }
         
-        public DataObjects.Model.clsZipFile getSettle() {
+        public Model.clsZipFile getSettle() {
             return base.Channel.getSettle();
         }
         
-        public DataObjects.Model.clsZipFile GetClient(System.DateTime startDate, System.DateTime endDate) {
+        public Model.clsZipFile GetClient(System.DateTime startDate, System.DateTime endDate) {
             return base.Channel.GetClient(startDate, endDate);
         }
         
-        public DataObjects.Model.clsZipFile GenerateContract(out System.Collections.Generic.List<string> VFilePaths, out string vXmlFilePath, out string datPath, out string VOpenPosFile, out string VFinanceBalFile, System.DateTime startDate, System.DateTime endDate, System.Collections.Generic.List<DataObjects.Model.getSettlementMaster> lstFinalSettle, System.Collections.Generic.List<DataObjects.Model.UtilitySC.ContractFileGenerationSc> lstFinalClient, int tnIgnoreinstitution, int tnIgnoresubbroker, int tnPrintbouncedcontract, int tnOnlyfailures, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcDigitalprovider, string tcreportLoc, int tnOnlyEConfirm, string ReportLocation, int tnAnglselection, int tnGSTContract, int tnEnableclearcorp) {
+        public Model.clsZipFile GenerateContract(out System.Collections.Generic.List<string> VFilePaths, out string vXmlFilePath, out string datPath, out string VOpenPosFile, out string VFinanceBalFile, System.DateTime startDate, System.DateTime endDate, System.Collections.Generic.List<Model.getSettlementMaster> lstFinalSettle, System.Collections.Generic.List<Model.UtilitySC.ContractFileGenerationSc> lstFinalClient, int tnIgnoreinstitution, int tnIgnoresubbroker, int tnPrintbouncedcontract, int tnOnlyfailures, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcDigitalprovider, string tcreportLoc, int tnOnlyEConfirm, string ReportLocation, int tnAnglselection, int tnGSTContract, int tnEnableclearcorp) {
             return base.Channel.GenerateContract(out VFilePaths, out vXmlFilePath, out datPath, out VOpenPosFile, out VFinanceBalFile, startDate, endDate, lstFinalSettle, lstFinalClient, tnIgnoreinstitution, tnIgnoresubbroker, tnPrintbouncedcontract, tnOnlyfailures, tnIgnoreeconfirm, tnIgnoreFamily, tcDigitalprovider, tcreportLoc, tnOnlyEConfirm, ReportLocation, tnAnglselection, tnGSTContract, tnEnableclearcorp);
         }
         
-        public DataObjects.Model.clsZipFile derivativescontractPDF(out System.Collections.Generic.List<string> vXmlFileName, System.Collections.Generic.List<DataObjects.Model.getSettlementMaster> lstFinalClient, string tcClientfilter, int tnPrintbouncedcontract, int tnOnlyfailures, int tnAnglselection, bool tlContbillcombine, string tcScripfilter, int tnSortorder, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcCliinstfilter, string tcStartClientCode, string tcEndClientCode) {
+        public Model.clsZipFile derivativescontractPDF(out System.Collections.Generic.List<string> vXmlFileName, System.Collections.Generic.List<Model.getSettlementMaster> lstFinalClient, string tcClientfilter, int tnPrintbouncedcontract, int tnOnlyfailures, int tnAnglselection, bool tlContbillcombine, string tcScripfilter, int tnSortorder, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcCliinstfilter, string tcStartClientCode, string tcEndClientCode) {
             return base.Channel.derivativescontractPDF(out vXmlFileName, lstFinalClient, tcClientfilter, tnPrintbouncedcontract, tnOnlyfailures, tnAnglselection, tlContbillcombine, tcScripfilter, tnSortorder, tnEntirecontract, tnStartcontractno, tnEndcontractno, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, tcCliinstfilter, tcStartClientCode, tcEndClientCode);
         }
         
@@ -372,15 +372,15 @@ namespace FenraTo.UtilityServiceProxy {
             return base.Channel.GetCommodity(tcFirmNumber);
         }
         
-        public DataObjects.Model.clsZipFile getDerSett(System.DateTime startDate, System.DateTime endDate, System.Collections.Generic.List<DataObjects.Model.getSettlementMaster> lstFinalSettle) {
+        public Model.clsZipFile getDerSett(System.DateTime startDate, System.DateTime endDate, System.Collections.Generic.List<Model.getSettlementMaster> lstFinalSettle) {
             return base.Channel.getDerSett(startDate, endDate, lstFinalSettle);
         }
         
-        public DataObjects.Model.clsZipFile GetDateRange(System.DateTime startDate, System.DateTime endDate) {
+        public Model.clsZipFile GetDateRange(System.DateTime startDate, System.DateTime endDate) {
             return base.Channel.GetDateRange(startDate, endDate);
         }
         
-        public DataObjects.Model.clsZipFile getFirmNum() {
+        public Model.clsZipFile getFirmNum() {
             return base.Channel.getFirmNum();
         }
         
@@ -392,7 +392,7 @@ namespace FenraTo.UtilityServiceProxy {
             return base.Channel.delClientList(cClientCode);
         }
         
-        public DataObjects.Model.clsZipFile getExchImpExchTurnover() {
+        public Model.clsZipFile getExchImpExchTurnover() {
             return base.Channel.getExchImpExchTurnover();
         }
         
@@ -400,19 +400,19 @@ namespace FenraTo.UtilityServiceProxy {
             return base.Channel.ImportExchTurnover(tcExchange, tcFileName, tdDwnldDate, tnFileType, tcOperation, tcScriptFile);
         }
         
-        public DataObjects.Model.clsZipFile getCBCodeForPrePrint() {
+        public Model.clsZipFile getCBCodeForPrePrint() {
             return base.Channel.getCBCodeForPrePrint();
         }
         
-        public string SaveChequeSetup(System.Collections.Generic.List<DataObjects.Model.PrePrintChequeSetupSC> lst, System.Collections.Generic.List<DataObjects.Model.PrePrintChequeSetupSC> lstBank, System.Collections.Generic.List<DataObjects.Model.PrePrintChequeSetupSC> lstBranch, bool isGlobalSetting) {
+        public string SaveChequeSetup(System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lst, System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lstBank, System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lstBranch, bool isGlobalSetting) {
             return base.Channel.SaveChequeSetup(lst, lstBank, lstBranch, isGlobalSetting);
         }
         
-        public DataObjects.Model.clsZipFile getChequeSetup(out System.Collections.Generic.List<string> RoleButton, string tcBankCode, string tcBranchCode) {
+        public Model.clsZipFile getChequeSetup(out System.Collections.Generic.List<string> RoleButton, string tcBankCode, string tcBranchCode) {
             return base.Channel.getChequeSetup(out RoleButton, tcBankCode, tcBranchCode);
         }
         
-        public DataObjects.Model.clsZipFile getCBCodeForPrePrintWin() {
+        public Model.clsZipFile getCBCodeForPrePrintWin() {
             return base.Channel.getCBCodeForPrePrintWin();
         }
         
@@ -420,19 +420,19 @@ namespace FenraTo.UtilityServiceProxy {
             return base.Channel.SaveChequeSetupWin(lst, lstBank, lstBranch, ChkGlobalSetting);
         }
         
-        public DataObjects.Model.clsZipFile getChequeSetupWin(out System.Collections.Generic.List<string> RoleButton, string tcBankCode, string tcBranchCode) {
+        public Model.clsZipFile getChequeSetupWin(out System.Collections.Generic.List<string> RoleButton, string tcBankCode, string tcBranchCode) {
             return base.Channel.getChequeSetupWin(out RoleButton, tcBankCode, tcBranchCode);
         }
         
-        public DataObjects.Model.clsZipFile getExchangeBranchCode() {
+        public Model.clsZipFile getExchangeBranchCode() {
             return base.Channel.getExchangeBranchCode();
         }
         
-        public DataObjects.Model.clsZipFile getCommonContractSetup(string tcExchCode, string tcBranchCode) {
+        public Model.clsZipFile getCommonContractSetup(string tcExchCode, string tcBranchCode) {
             return base.Channel.getCommonContractSetup(tcExchCode, tcBranchCode);
         }
         
-        public string SaveCommonContractSetup(System.Collections.Generic.List<DataObjects.Model.PrePrintedCommonContractSC> lst, System.Collections.Generic.List<DataObjects.Model.PrePrintedCommonContractSC> lstExch, System.Collections.Generic.List<DataObjects.Model.PrePrintedCommonContractSC> lstBranch, bool isMergeContractSetting) {
+        public string SaveCommonContractSetup(System.Collections.Generic.List<Model.PrePrintedCommonContractSC> lst, System.Collections.Generic.List<Model.PrePrintedCommonContractSC> lstExch, System.Collections.Generic.List<Model.PrePrintedCommonContractSC> lstBranch, bool isMergeContractSetting) {
             return base.Channel.SaveCommonContractSetup(lst, lstExch, lstBranch, isMergeContractSetting);
         }
     }
