@@ -6,8 +6,6 @@ namespace FenraTo.AddonProxy {
     using System.ServiceModel.Description;
     using System.ServiceModel.Dispatcher;
     using System.ServiceModel.Channels;
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class AddonServiceClient : System.ServiceModel.ClientBase<AddonService>, AddonService {
         public void DownloadFileAsync(string FileName, object userState = null) {
             AddonServiceClient OBJ = this;

@@ -10,8 +10,6 @@ using TalteTra;using Model;
 
 namespace FenraTo.AddonProxy
 {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class AddonServiceClient : System.ServiceModel.ClientBase<AddonService>, AddonService
     {
         

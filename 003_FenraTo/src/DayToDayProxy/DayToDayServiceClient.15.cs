@@ -2,8 +2,6 @@ namespace FenraTo.DayToDayProxy {
     using System;
     
     
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<FenraTo.DayToDayProxy.DayToDayService>, FenraTo.DayToDayProxy.DayToDayService {
         public event System.EventHandler<FenraTo.DayToDayProxy.getExchangeOfDateCompletedEventArgs> getExchangeOfDateCompleted {
             add {

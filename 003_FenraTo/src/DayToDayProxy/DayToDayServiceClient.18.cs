@@ -1,8 +1,6 @@
 namespace FenraTo.DayToDayProxy {
     
     
-    [System.CodeDom.Compiler.GeneratedCode("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<DayToDayService>, DayToDayService {
         
         public event System.EventHandler<getcompaylistCompletedEventArgs> getcompaylistCompleted;

@@ -4,8 +4,6 @@ using System.ComponentModel;
 
 namespace FenraTo.DayToDayProxy
 {
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<DayToDayService>, DayToDayService
     {
         #region LD

@@ -5,8 +5,6 @@ namespace FenraTo.MISReportProxy {
     using System;
 
     /// <remarks/>
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MISReportsServiceClient : System.ServiceModel.ClientBase<MISReportsService>, MISReportsService {
         
         private System.Threading.SendOrPostCallback getAdvanceSelectionOperationCompleted;

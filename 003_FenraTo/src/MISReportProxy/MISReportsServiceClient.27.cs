@@ -1,7 +1,5 @@
 namespace FenraTo.MISReportProxy {
     using System;
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class MISReportsServiceClient : System.ServiceModel.ClientBase<MISReportsService>, MISReportsService {
         private sealed partial class fai {
             internal sealed partial class faj {

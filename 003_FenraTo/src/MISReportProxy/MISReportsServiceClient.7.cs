@@ -2,8 +2,6 @@ namespace FenraTo.MISReportProxy {
     using System;
     
     
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class MISReportsServiceClient : System.ServiceModel.ClientBase<MISReportsService>, MISReportsService {
 
         public event System.EventHandler<getCrossMonthDosFileCompletedEventArgs> getCrossMonthDosFileCompleted;

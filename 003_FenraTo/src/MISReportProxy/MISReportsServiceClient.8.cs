@@ -1,6 +1,4 @@
 namespace FenraTo.MISReportProxy {
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class MISReportsServiceClient : System.ServiceModel.ClientBase<FenraTo.MISReportProxy.MISReportsService>, FenraTo.MISReportProxy.MISReportsService {
         
         public event System.EventHandler<getDosActualProfitLossCompletedEventArgs> getDosActualProfitLossCompleted;

@@ -7,11 +7,6 @@ namespace FenraTo.MainReportProxy
     using System.ServiceModel;
     using Model;
 
-    [GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [ServiceContractAttribute(ConfigurationName="MainReportsService")]
-    public partial interface MainReportsService
-    {
-    }
 
     [DebuggerStepThroughAttribute()]
     [GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]

@@ -2,8 +2,6 @@ namespace FenraTo.MainReportProxy {
     using System;
     
     
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService {
         
         private System.EventHandler<ChequedetailsCompletedEventArgs> ChequedetailsCompleted_Field;

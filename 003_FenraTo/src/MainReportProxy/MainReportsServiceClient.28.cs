@@ -22,8 +22,6 @@ using LD.Hub.ModelBase;
 
 namespace FenraTo.MainReportProxy
 {
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService
     {
         #region jvforReversalfin

@@ -3,8 +3,6 @@ namespace FenraTo.MainReportProxy {
 	using System;
 	
 	
-	[System.Diagnostics.DebuggerStepThroughAttribute()]
-	[System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
 	public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService {
 		
 		private System.EventHandler<getSettlementmasterCompletedEventArgs> getSettlementmasterCompletedHandler;

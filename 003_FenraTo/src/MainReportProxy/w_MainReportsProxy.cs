@@ -2,13 +2,7 @@ namespace FenraTo.MainReportProxy {
     using System;
     using System.Diagnostics;
     using System.Collections.Generic;
-    
-    
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.0.30319.33439")]
-    [System.ServiceModel.ServiceContractAttribute(ConfigurationName="MainReportProxy.MainReportsService")]
-    public partial interface MainReportsService {
-    }
+
     
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService {
         

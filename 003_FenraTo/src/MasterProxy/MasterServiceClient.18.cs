@@ -1,8 +1,6 @@
 namespace FenraTo.MasterProxy {
     using System.Diagnostics;
 
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
         
         public event System.EventHandler<GetClientScripBrokerageUpdateCompletedEventArgs> GetClientScripBrokerageUpdateCompleted;

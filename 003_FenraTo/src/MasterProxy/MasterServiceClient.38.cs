@@ -2,8 +2,6 @@ namespace FenraTo.MasterProxy {
     using System;
     
 
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraTo.MasterProxy.MasterService>, FenraTo.MasterProxy.MasterService {
         public void getGenOptVIAsync(string tcClientCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {

@@ -4,8 +4,6 @@ using System.ComponentModel;
 using System.Threading;
 
 namespace FenraTo.MasterProxy {
-    [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [global::System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
         public partial class SetSetupParametersCompletedEventArgs : AsyncCompletedEventArgs {
             /// <summary>

@@ -2,8 +2,6 @@ namespace FenraTo.MasterProxy {
     using System;
     
     
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
         public void getSearchMasterAsync(int tnAngleselection, string lcFilter, int tnOptionNo, string tcsubstring, object userState = null) {
             MasterServiceClient ser = (MasterServiceClient)this;

@@ -5,8 +5,6 @@ using Model;
 using Model.Paramaters;
 namespace FenraTo.MasterProxy
 {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService
     {
 

@@ -11,8 +11,6 @@ using Utility;
 
 
 namespace FenraTo.MasterProxy {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterProxy.MasterService>, MasterProxy.MasterService {
         
         public void getScripexbooktypeAsync(string tcCode, string tnMarket, string tcScripcode, object userState) {

@@ -1,8 +1,6 @@
 namespace FenraTo.MasterProxy {
     
     
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraTo.MasterProxy.MasterService>, FenraTo.MasterProxy.MasterService {
         
         private System.EventHandler<FenraTo.MasterProxy.CreateFirmCompletedEventArgs> CreateFirmOperationCompleted;

@@ -3,8 +3,6 @@ namespace FenraTo.QueryDataProxy
     using System;
     using System.CodeDom.Compiler;
 
-    [System.Diagnostics.DebuggerStepThrough()]
-    [GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService
     {
         public void FillDelayedExchChgAsync(object userState = null)

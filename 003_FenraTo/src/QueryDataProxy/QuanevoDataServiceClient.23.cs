@@ -11,8 +11,6 @@ namespace FenraTo.QueryDataProxy
     using Helper;
     using System.Collections.Generic;
 
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QueryDataProxy.QuanevoDataService>, QueryDataProxy.QuanevoDataService
     {
         #region GetTransactionDosFile

@@ -15,8 +15,6 @@ using LDMain.SocketService;
 namespace FenraTo.QueryDataProxy
 
 {
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<FenraTo.QueryDataProxy.QuanevoDataService>, FenraTo.QueryDataProxy.QuanevoDataService
     {
         public void getShareIODematDosFileAsync(string Clientcodes, NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria, object userState = null)

@@ -2,8 +2,6 @@ namespace FenraTo.QueryDataProxy {
     using System;
     
     
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
         public event System.EventHandler<getStocklimitMasterCompletedEventArgs> getStocklimitMasterCompleted;
 

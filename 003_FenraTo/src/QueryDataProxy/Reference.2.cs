@@ -2,9 +2,7 @@ namespace FenraTo.QueryDataProxy {
     using System.Xml.Serialization;
 
     /// <remarks/>
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
 
-    [System.ServiceModel.ServiceContractAttribute(ConfigurationName="QuanevoDataService")]
     public partial interface QuanevoDataService {
         
         [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getSettlementDetails", ReplyAction="http://tempuri.org/QuanevoDataService/getSettlementDetailsResponse")]
@@ -433,8 +431,6 @@ namespace FenraTo.QueryDataProxy {
     }
 
     /// <remarks/>
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
 
         private sealed class GetSettlementDetailsCall {

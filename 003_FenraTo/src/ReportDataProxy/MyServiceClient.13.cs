@@ -1,8 +1,6 @@
 namespace FenraTo.ReportDataProxy {
     
     
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
         
         public event System.EventHandler<getBulkdealdetailsDosFileCompletedEventArgs> getBulkdealdetailsDosFileCompleted;

@@ -1,7 +1,5 @@
 namespace FenraTo.ReportDataProxy {
     using FenraTo.ReportDataProxy;
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
 
         public void GetPoaToNbfcInstructionAsync(string tcDpid, string tcDepository, System.DateTime tdExecutiondate, int tnEntireserialno, long tnStartserial, long tnEndserial, string tcTransfertype, string tcInstructiontype, string tcExchangecode, bool tlInterdepository, string tcOperation, string OptionType, int tnReinitialize, object userState = null) {

@@ -3,8 +3,6 @@
 namespace FenraTo.ReportDataProxy {
     
     
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
 
         private void Onderpossummaryheaders(object CsvEnc) {

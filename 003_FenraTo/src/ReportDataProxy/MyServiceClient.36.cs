@@ -12,8 +12,6 @@ namespace FenraTo.ReportDataProxy
     /// <summary>
     /// Represents the methods available through the proxy.
     /// </summary>
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService
     {
 

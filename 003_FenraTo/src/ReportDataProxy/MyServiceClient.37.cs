@@ -1,8 +1,6 @@
 using System;
 
 namespace FenraTo.ReportDataProxy {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void getBulkdealdetailsDosFileAsync(string FileName, System.DateTime TransactionDate, string cOutputFileName, int tnNoOfCopies, string Settlement, string tcAction, string BulkTrades, bool RunDate, bool RunTime, object userState = null) {

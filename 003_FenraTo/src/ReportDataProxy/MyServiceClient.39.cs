@@ -8,7 +8,6 @@ namespace FenraTo.ReportDataProxy
     using System.ServiceModel;
     using System.Windows;
 
-    [GeneratedCode("System.ServiceModel", "4.0.0.0"), DebuggerStepThrough]
     public partial class MyServiceClient : ClientBase<MyService>, MyService
     {
         private sealed partial class ggu

@@ -13,8 +13,6 @@ namespace FenraTo.ReportDataProxy
     /// <summary>
     /// MyRecoClient for Services
     /// </summary>
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService
     {
         #region Material Receipt Methods

@@ -1,8 +1,6 @@
 namespace FenraTo.ReportDataProxy {
     
     
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<FenraTo.ReportDataProxy.MyService>, FenraTo.ReportDataProxy.MyService {
         private System.EventHandler<BillSummary1CompletedEventArgs> BillSummary1CompletedEventHandler;
 

@@ -1,8 +1,6 @@
 namespace FenraTo.ReportProgressDuplexProxy {
     
     
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class ReportProgressServiceClient : System.ServiceModel.DuplexClientBase<FenraTo.ReportProgressDuplexProxy.IReportProgressService>, FenraTo.ReportProgressDuplexProxy.IReportProgressService {
         
         public void PoaBenimpoAsync(System.DateTime tdValuedate, string tcDepository, string tcFilename, string tcPoacode, string strOptionName, string strPOAFileType, int inignoreholidays, int innsdledpm, string lccmainfilename, int lnPersonalFee, string cMarginFileName, string tcMailMarginFileName, int inintraday, int nIgnoreinactive, int inindp37file, int nIgnorenonpoa, int inIncludesaturday, int SpeedECSV, int SHCILNSDLPledge) {

@@ -1,6 +1,4 @@
 namespace FenraTo.ReportProgressDuplexProxy {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class ReportProgressServiceClient : System.ServiceModel.DuplexClientBase<IReportProgressService>, IReportProgressService {
         private BeginOperationDelegate onBegingetCashSegmentDetailsPDFDelegate;
         

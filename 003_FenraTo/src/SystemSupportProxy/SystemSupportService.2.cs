@@ -1,6 +1,4 @@
 namespace FenraTo.SystemSupportProxy {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.ServiceModel.ServiceContractAttribute(Namespace="", ConfigurationName="SystemSupportProxy.SystemSupportService")]
     public partial interface SystemSupportService {
         
         [System.ServiceModel.OperationContractAttribute(Action="urn:SystemSupportService/updateMasterlabel", ReplyAction="urn:SystemSupportService/updateMasterlabelResponse")]

@@ -9,8 +9,6 @@ namespace FenraTo.SystemSupportProxy {
     /// <summary>
     /// SystemSupportService
     ///</summary>
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase<FenraTo.SystemSupportProxy.SystemSupportService>, FenraTo.SystemSupportProxy.SystemSupportService {
         private sealed partial class grw {
             

@@ -2,8 +2,6 @@ namespace FenraTo.SystemSupportProxy {
     using System;
     
     
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase<SystemSupportService>, SystemSupportService {
         
         public void getGroupDetailsAsync(object userState = null) {

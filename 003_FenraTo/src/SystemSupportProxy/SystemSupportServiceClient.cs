@@ -8,8 +8,6 @@ namespace FenraTo.SystemSupportProxy
     using SolvoRa;
     using Model;
 
-    [GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [DebuggerStepThroughAttribute()]
     public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase<SystemSupportService>,SystemSupportService
     {
         private System.EventHandler<getFirmrightsCompletedEventArgs> _getFirmrightsCompleted;

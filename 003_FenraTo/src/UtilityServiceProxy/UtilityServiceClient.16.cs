@@ -4,8 +4,6 @@ using Model;
 using System.Collections.Generic;
 using Model;
 namespace FenraTo.UtilityServiceProxy {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class UtilityServiceClient : System.ServiceModel.ClientBase<UtilityServiceProxy.UtilityService>, UtilityService {
         public event System.EventHandler<getUnregisteredSubBrokDetailsCompletedEventArgs> getUnregisteredSubBrokCompleted;
         public event System.EventHandler<ExportsierraCompletedEventArgs> ExportsierraCompleted;

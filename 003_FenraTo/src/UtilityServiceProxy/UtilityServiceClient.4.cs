@@ -9,8 +9,6 @@ using System.Windows.Forms;
 
 namespace FenraTo.UtilityServiceProxy
 {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class UtilityServiceClient : System.ServiceModel.ClientBase<UtilityService>, UtilityService
     {
         public event System.EventHandler<getRelFTDelMastExportCompletedEventArgs> getRelFTDelMastExportCompleted;

@@ -4,8 +4,6 @@ using System.ServiceModel;
 
 namespace FenraTo.UtilityServiceProxy
 {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class UtilityServiceClient : System.ServiceModel.ClientBase<FenraTo.UtilityServiceProxy.UtilityService>, FenraTo.UtilityServiceProxy.UtilityService
     {
         public event EventHandler<getLockDetailCompletedEventArgs> getLockDetailCompleted;

@@ -1,6 +1,4 @@
 namespace FenraTo.UtilityServiceProxy {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class UtilityServiceClient : System.ServiceModel.ClientBase<UtilityService>, UtilityService {
 
         public void SaveChequeSetupAsync(System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lst, System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lstBank, System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lstBranch, bool isGlobalSetting, object userState = null) {

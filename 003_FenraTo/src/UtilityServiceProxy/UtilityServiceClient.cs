@@ -1,8 +1,6 @@
 namespace FenraTo.UtilityServiceProxy {
     
     
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class UtilityServiceClient : System.ServiceModel.ClientBase<FenraTo.UtilityServiceProxy.UtilityService>, FenraTo.UtilityServiceProxy.UtilityService {
         
         private System.EventHandler<getCCLookupCompletedEventArgs> _getCCLookupCompleted;
