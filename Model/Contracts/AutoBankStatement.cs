@@ -8,25 +8,25 @@ namespace Model
     public class AutoBankStatement
     {
         [DataMember]
-        public string nEntrynumber { get; set; }
+        public int nEntrynumber { get; set; }
 
         [DataMember]
         public string cVouchernumber { get; set; }
 
         [DataMember]
-        public string isSelected { get; set; }
+        public bool isSelected { get; set; }
 
         [DataMember]
-        public string nCreditamount { get; set; }
+        public double nCreditamount { get; set; }
 
         [DataMember]
-        public string nDebitamount { get; set; }
+        public double nDebitamount { get; set; }
 
         [DataMember]
         public string transactionDate { get; set; }
 
         [DataMember]
-        public string nBankreco { get; set; }
+        public double nBankreco { get; set; }
 
         [DataMember]
         public string rowStatus { get; set; }
@@ -35,15 +35,15 @@ namespace Model
         public string cChequeno { get; set; }
 
         [DataMember]
-        public string RecordModified { get; set; }
+        public bool RecordModified { get; set; }
 
         [DataMember]
         public string rowData { get; set; }
 
         [DataMember]
-        public string isEnabled { get; set; }
+        public bool isEnabled { get; set; }
 
         [DataMember]
-        public string nOldBankreco { get; set; }
+        public double nOldBankreco { get; set; }
     }
 }

@@ -29,9 +29,9 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string NSTKAVAILABLE { get; set; }
+        public double NSTKAVAILABLE { get; set; }
 
         [DataMember]
-        public string Indexvalue { get; set; }
+        public int Indexvalue { get; set; }
     }
 }

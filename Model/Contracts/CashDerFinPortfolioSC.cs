@@ -23,9 +23,9 @@ namespace Model
         public string cScripname { get; set; }
 
         [DataMember]
-        public string IsDashBoard { get; set; }
+        public bool IsDashBoard { get; set; }
 
         [DataMember]
-        public string OptOption { get; set; }
+        public int OptOption { get; set; }
     }
 }

@@ -8,18 +8,18 @@ namespace Model
     public class CreditDetailsParam
     {
         [DataMember]
-        public string cOptionName { get; set; }
+        public enmOptionNames cOptionName { get; set; }
 
         [DataMember]
-        public string dCashPayoutDate { get; set; }
+        public DateTime dCashPayoutDate { get; set; }
 
         [DataMember]
-        public string dFOPayoutDate { get; set; }
+        public DateTime dFOPayoutDate { get; set; }
 
         [DataMember]
         public string cProductDescription { get; set; }
 
         [DataMember]
-        public string dTransactionDate { get; set; }
+        public DateTime dTransactionDate { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string ccboSelectionCriteria { get; set; }
 
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
         public string cccboFirm { get; set; }
@@ -38,18 +38,18 @@ namespace Model
         public string DateSetting { get; set; }
 
         [DataMember]
-        public string ctxtCheque { get; set; }
+        public double ctxtCheque { get; set; }
 
         [DataMember]
-        public string lchkIgNBFC { get; set; }
+        public bool lchkIgNBFC { get; set; }
 
         [DataMember]
         public string ncboTranto { get; set; }
 
         [DataMember]
-        public string nchkDedDay { get; set; }
+        public double nchkDedDay { get; set; }
 
         [DataMember]
-        public string ntxtBatchNo { get; set; }
+        public double ntxtBatchNo { get; set; }
     }
 }

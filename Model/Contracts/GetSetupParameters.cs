@@ -11,10 +11,10 @@ namespace Model
         public string CFaYear { get; set; }
 
         [DataMember]
-        public string DFinancialStartDate { get; set; }
+        public DateTime DFinancialStartDate { get; set; }
 
         [DataMember]
-        public string DFinancialEndDate { get; set; }
+        public DateTime DFinancialEndDate { get; set; }
 
         [DataMember]
         public string CDelRequestEndTime { get; set; }
@@ -29,10 +29,10 @@ namespace Model
         public string cUccregdcutofftime { get; set; }
 
         [DataMember]
-        public string _DLDStartDate { get; set; }
+        public DateTime _DLDStartDate { get; set; }
 
         [DataMember]
-        public string NNbfcBreakupValue { get; set; }
+        public long NNbfcBreakupValue { get; set; }
 
         [DataMember]
         public string CBackupDrive { get; set; }
@@ -50,16 +50,16 @@ namespace Model
         public string CNewVersion { get; set; }
 
         [DataMember]
-        public string DGlobalEndDate { get; set; }
+        public DateTime DGlobalEndDate { get; set; }
 
         [DataMember]
-        public string DGlobalStartDate { get; set; }
+        public DateTime DGlobalStartDate { get; set; }
 
         [DataMember]
-        public string NNbfcMinimumBalance { get; set; }
+        public long NNbfcMinimumBalance { get; set; }
 
         [DataMember]
-        public string NSEBIMTFNETWORTH { get; set; }
+        public long NSEBIMTFNETWORTH { get; set; }
 
         [DataMember]
         public string CASPEmail { get; set; }
@@ -284,49 +284,49 @@ namespace Model
         public string Ccinnumber { get; set; }
 
         [DataMember]
-        public string DITRCASHMARKETDATE { get; set; }
+        public DateTime DITRCASHMARKETDATE { get; set; }
 
         [DataMember]
-        public string DITRENDCASHDATE { get; set; }
+        public DateTime DITRENDCASHDATE { get; set; }
 
         [DataMember]
-        public string DITRENDFODATE { get; set; }
+        public DateTime DITRENDFODATE { get; set; }
 
         [DataMember]
-        public string DITRFOMARKETDATE { get; set; }
+        public DateTime DITRFOMARKETDATE { get; set; }
 
         [DataMember]
-        public string DITRSTARTCASHDATE { get; set; }
+        public DateTime DITRSTARTCASHDATE { get; set; }
 
         [DataMember]
-        public string DITRSTARTFODATE { get; set; }
+        public DateTime DITRSTARTFODATE { get; set; }
 
         [DataMember]
-        public string DLDEndDate { get; set; }
+        public DateTime DLDEndDate { get; set; }
 
         [DataMember]
-        public string DLDStartDate { get; set; }
+        public DateTime DLDStartDate { get; set; }
 
         [DataMember]
-        public string NALTERNETSMSPROVIDER { get; set; }
+        public int NALTERNETSMSPROVIDER { get; set; }
 
         [DataMember]
-        public string NAllowMultiLogin { get; set; }
+        public int NAllowMultiLogin { get; set; }
 
         [DataMember]
-        public string NAllowSingleSession { get; set; }
+        public int NAllowSingleSession { get; set; }
 
         [DataMember]
-        public string NAllowSingleSignOn { get; set; }
+        public int NAllowSingleSignOn { get; set; }
 
         [DataMember]
-        public string NNbfcClientLimit { get; set; }
+        public int NNbfcClientLimit { get; set; }
 
         [DataMember]
-        public string NNbfcNetWorth { get; set; }
+        public long NNbfcNetWorth { get; set; }
 
         [DataMember]
-        public string NSMSProvider { get; set; }
+        public int NSMSProvider { get; set; }
 
         [DataMember]
         public string _CHDFCepay { get; set; }
@@ -338,7 +338,7 @@ namespace Model
         public string _CLDNsdlBackOffice { get; set; }
 
         [DataMember]
-        public string _DLDEndDate { get; set; }
+        public DateTime _DLDEndDate { get; set; }
 
         [DataMember]
         public string _NNbfcClientLimit { get; set; }

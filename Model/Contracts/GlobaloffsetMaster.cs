@@ -23,7 +23,7 @@ namespace Model
         public string NROWNUMBER { get; set; }
 
         [DataMember]
-        public string nSelect { get; set; }
+        public bool nSelect { get; set; }
 
         [DataMember]
         public string NPRODUCTCODE { get; set; }

@@ -8,9 +8,9 @@ namespace Model
     public class ImageSourceSC
     {
         [DataMember]
-        public string Id { get; set; }
+        public int Id { get; set; }
 
         [DataMember]
-        public string ImageData { get; set; }
+        public byte[] ImageData { get; set; }
     }
 }

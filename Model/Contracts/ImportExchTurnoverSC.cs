@@ -14,13 +14,13 @@ namespace Model
         public string EXCHANGECODE { get; set; }
 
         [DataMember]
-        public string NSELECT { get; set; }
+        public bool NSELECT { get; set; }
 
         [DataMember]
         public string STATUS { get; set; }
 
         [DataMember]
-        public string DOWNLOADDATE { get; set; }
+        public DateTime DOWNLOADDATE { get; set; }
 
         [DataMember]
         public string OPERATIONCODE { get; set; }
@@ -29,7 +29,7 @@ namespace Model
         public string FILENAME { get; set; }
 
         [DataMember]
-        public string NSCRIPTFILE { get; set; }
+        public bool NSCRIPTFILE { get; set; }
 
         [DataMember]
         public string SEGPERMITTED { get; set; }

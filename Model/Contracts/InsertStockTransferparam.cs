@@ -8,16 +8,16 @@ namespace Model
     public class InsertStockTransferparam
     {
         [DataMember]
-        public string Qty { get; set; }
+        public double? Qty { get; set; }
 
         [DataMember]
-        public string TransDate { get; set; }
+        public DateTime? TransDate { get; set; }
 
         [DataMember]
         public string SelectedBseEXchItem { get; set; }
 
         [DataMember]
-        public string Trasdt { get; set; }
+        public DateTime? Trasdt { get; set; }
 
         [DataMember]
         public string ExchCode { get; set; }

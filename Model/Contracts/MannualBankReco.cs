@@ -11,6 +11,6 @@ namespace Model
         public string NBANKRECO { get; set; }
 
         [DataMember]
-        public string NOLDBANKRECO { get; set; }
+        public int NOLDBANKRECO { get; set; }
     }
 }

@@ -11,10 +11,10 @@ namespace Model
         public string RowState { get; set; }
 
         [DataMember]
-        public string NFINAL_RAT1 { get; set; }
+        public double NFINAL_RAT1 { get; set; }
 
         [DataMember]
-        public string NMARKETRATE { get; set; }
+        public double NMARKETRATE { get; set; }
 
         [DataMember]
         public string CBUYSELL { get; set; }
@@ -26,10 +26,10 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public double NQUANTITY { get; set; }
 
         [DataMember]
-        public string ORIGNALNFINAL_RAT1 { get; set; }
+        public double ORIGNALNFINAL_RAT1 { get; set; }
 
         [DataMember]
         public string NTRADEABLELOT { get; set; }
@@ -53,10 +53,10 @@ namespace Model
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string NGENERALDENOMINATOR { get; set; }
+        public double NGENERALDENOMINATOR { get; set; }
 
         [DataMember]
-        public string NGENERALNUMERATOR { get; set; }
+        public int NGENERALNUMERATOR { get; set; }
 
         [DataMember]
         public string NSETTLEMENT { get; set; }
@@ -80,10 +80,10 @@ namespace Model
         public string CUNITOFTRADING { get; set; }
 
         [DataMember]
-        public string NBASEUNIT { get; set; }
+        public double NBASEUNIT { get; set; }
 
         [DataMember]
-        public string NPRICEDENOMINATOR { get; set; }
+        public double NPRICEDENOMINATOR { get; set; }
 
         [DataMember]
         public string NPRICENUMERATOR { get; set; }
@@ -92,7 +92,7 @@ namespace Model
         public string NTRANSACTION { get; set; }
 
         [DataMember]
-        public string nLotQuantity { get; set; }
+        public double nLotQuantity { get; set; }
 
         [DataMember]
         public string CBOOKTYPE { get; set; }

@@ -11,12 +11,12 @@ namespace Model
         public string CEXCHANGE { get; set; }
 
         [DataMember]
-        public string NSelect { get; set; }
+        public bool NSelect { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }
 
         [DataMember]
-        public string tnApplyreversemargin { get; set; }
+        public int tnApplyreversemargin { get; set; }
     }
 }

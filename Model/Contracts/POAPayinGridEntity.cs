@@ -8,7 +8,7 @@ namespace Model
     public class POAPayinGridEntity
     {
         [DataMember]
-        public string NSTKPICKUP { get; set; }
+        public double NSTKPICKUP { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }
@@ -38,10 +38,10 @@ namespace Model
         public string NBUYBACKRATE { get; set; }
 
         [DataMember]
-        public string NFINBALANCE { get; set; }
+        public double NFINBALANCE { get; set; }
 
         [DataMember]
-        public string NTOTALSHORTAGE { get; set; }
+        public double NTOTALSHORTAGE { get; set; }
 
         [DataMember]
         public string CBOOKTYPECODE { get; set; }
@@ -59,9 +59,9 @@ namespace Model
         public string CSENDSMS { get; set; }
 
         [DataMember]
-        public string NSTKAVAILABLE { get; set; }
+        public double? NSTKAVAILABLE { get; set; }
 
         [DataMember]
-        public string NVALLAN { get; set; }
+        public int NVALLAN { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class POAtoBenEntity
     {
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
         public string ExchBookType { get; set; }
@@ -50,10 +50,10 @@ namespace Model
         public string DateSetting { get; set; }
 
         [DataMember]
-        public string lnHairCut { get; set; }
+        public int lnHairCut { get; set; }
 
         [DataMember]
-        public string lnIgnoreAmt { get; set; }
+        public int lnIgnoreAmt { get; set; }
 
         [DataMember]
         public string cSelectionCriteriaValMemb { get; set; }

@@ -38,13 +38,13 @@ namespace Model
         public string CVALLAN { get; set; }
 
         [DataMember]
-        public string NCURRENTSTOCK { get; set; }
+        public int NCURRENTSTOCK { get; set; }
 
         [DataMember]
-        public string NPOAQTY { get; set; }
+        public int NPOAQTY { get; set; }
 
         [DataMember]
-        public string OP_DATE { get; set; }
+        public DateTime OP_DATE { get; set; }
 
         [DataMember]
         public string CISINELIGIBLE { get; set; }
@@ -53,7 +53,7 @@ namespace Model
         public string CL_DATE { get; set; }
 
         [DataMember]
-        public string PAYOUT_DATE_S { get; set; }
+        public DateTime PAYOUT_DATE_S { get; set; }
     }
 }
 

@@ -8,13 +8,13 @@ namespace Model
     public class PayoutAllocdetails
     {
         [DataMember]
-        public string NBENTRANSFER { get; set; }
+        public double NBENTRANSFER { get; set; }
 
         [DataMember]
-        public string NPICKUP { get; set; }
+        public double? NPICKUP { get; set; }
 
         [DataMember]
-        public string Ugrowhandle { get; set; }
+        public int Ugrowhandle { get; set; }
 
         [DataMember]
         public string CBENDPCODE { get; set; }
@@ -23,15 +23,15 @@ namespace Model
         public string CBENDPID { get; set; }
 
         [DataMember]
-        public string NDELQTY { get; set; }
+        public int NDELQTY { get; set; }
 
         [DataMember]
-        public string NHOLD { get; set; }
+        public int NHOLD { get; set; }
 
         [DataMember]
-        public string NINTERRETENTION { get; set; }
+        public int NINTERRETENTION { get; set; }
 
         [DataMember]
-        public string NTOBEGIVEN { get; set; }
+        public int NTOBEGIVEN { get; set; }
     }
 }

@@ -14,12 +14,12 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NEKYCDOUCMENTNO { get; set; }
+        public int NEKYCDOUCMENTNO { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
     }
 }

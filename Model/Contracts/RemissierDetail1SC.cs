@@ -20,55 +20,55 @@ namespace Model
         public string Subrok14 { get; set; }
 
         [DataMember]
-        public string Deliveryrate11 { get; set; }
+        public double Deliveryrate11 { get; set; }
 
         [DataMember]
-        public string Deliveryrate12 { get; set; }
+        public double Deliveryrate12 { get; set; }
 
         [DataMember]
-        public string Deliveryrate13 { get; set; }
+        public double Deliveryrate13 { get; set; }
 
         [DataMember]
-        public string Deliveryrate14 { get; set; }
+        public double Deliveryrate14 { get; set; }
 
         [DataMember]
-        public string Futuresrate11 { get; set; }
+        public double Futuresrate11 { get; set; }
 
         [DataMember]
-        public string Futuresrate12 { get; set; }
+        public double Futuresrate12 { get; set; }
 
         [DataMember]
-        public string Futuresrate13 { get; set; }
+        public double Futuresrate13 { get; set; }
 
         [DataMember]
-        public string Futuresrate14 { get; set; }
+        public double Futuresrate14 { get; set; }
 
         [DataMember]
-        public string Jobbingrate11 { get; set; }
+        public double Jobbingrate11 { get; set; }
 
         [DataMember]
-        public string Jobbingrate12 { get; set; }
+        public double Jobbingrate12 { get; set; }
 
         [DataMember]
-        public string Jobbingrate13 { get; set; }
+        public double Jobbingrate13 { get; set; }
 
         [DataMember]
-        public string Jobbingrate14 { get; set; }
+        public double Jobbingrate14 { get; set; }
 
         [DataMember]
-        public string Optionrate11 { get; set; }
+        public double Optionrate11 { get; set; }
 
         [DataMember]
-        public string Optionrate12 { get; set; }
+        public double Optionrate12 { get; set; }
 
         [DataMember]
-        public string Optionrate13 { get; set; }
+        public double Optionrate13 { get; set; }
 
         [DataMember]
-        public string Optionrate14 { get; set; }
+        public double Optionrate14 { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string OldJobbingrate1 { get; set; }
@@ -176,6 +176,6 @@ namespace Model
         public string cvolbrok14 { get; set; }
 
         [DataMember]
-        public string dtvalidupto { get; set; }
+        public DateTime dtvalidupto { get; set; }
     }
 }

@@ -8,10 +8,10 @@ namespace Model
     public class RoleMasterSC
     {
         [DataMember]
-        public string ROLEFLAG { get; set; }
+        public bool ROLEFLAG { get; set; }
 
         [DataMember]
-        public string NMENUINDEX { get; set; }
+        public long NMENUINDEX { get; set; }
 
         [DataMember]
         public string NROLEINDEX { get; set; }

@@ -11,12 +11,12 @@ namespace Model
         public string cChargeCode { get; set; }
 
         [DataMember]
-        public string nCashPercent { get; set; }
+        public double nCashPercent { get; set; }
 
         [DataMember]
-        public string nCollatralPercent { get; set; }
+        public double nCollatralPercent { get; set; }
 
         [DataMember]
-        public string nIncludePOAStock { get; set; }
+        public double nIncludePOAStock { get; set; }
     }
 }

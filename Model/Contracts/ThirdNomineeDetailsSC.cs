@@ -8,7 +8,7 @@ namespace Model
     public class ThirdNomineeDetailsSC
     {
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string c3rdNomineeProofID { get; set; }
@@ -59,7 +59,7 @@ namespace Model
         public string C3rdnomineetel3 { get; set; }
 
         [DataMember]
-        public string IsEnable { get; set; }
+        public bool IsEnable { get; set; }
 
         [DataMember]
         public string Masked3rdNomineepan { get; set; }
@@ -77,7 +77,7 @@ namespace Model
         public string c3rdNomineevid { get; set; }
 
         [DataMember]
-        public string n3rdNomineesharepper { get; set; }
+        public int n3rdNomineesharepper { get; set; }
 
         [DataMember]
         public string Dt3rdnomineedob { get; set; }

@@ -17,10 +17,10 @@ namespace Model
         public string CHARGECODE { get; set; }
 
         [DataMember]
-        public string IsICReadOnly { get; set; }
+        public bool IsICReadOnly { get; set; }
 
         [DataMember]
-        public string IsReadOnly { get; set; }
+        public bool IsReadOnly { get; set; }
 
         [DataMember]
         public string cExchcode { get; set; }

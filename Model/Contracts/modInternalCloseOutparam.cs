@@ -11,19 +11,19 @@ namespace Model
         public string cCashsettlementfilter { get; set; }
 
         [DataMember]
-        public string nDratleastavg { get; set; }
+        public int nDratleastavg { get; set; }
 
         [DataMember]
-        public string nOnMarketRate { get; set; }
+        public int nOnMarketRate { get; set; }
 
         [DataMember]
-        public string Trasdt { get; set; }
+        public DateTime? Trasdt { get; set; }
 
         [DataMember]
         public string cmbCloseout { get; set; }
 
         [DataMember]
-        public string Closeoutdt { get; set; }
+        public DateTime? Closeoutdt { get; set; }
 
         [DataMember]
         public string cInternalfilter { get; set; }

@@ -8,19 +8,19 @@ namespace Model
     public class modMakerCheckerClearanceparam
     {
         [DataMember]
-        public string tnParticularexchange { get; set; }
+        public int tnParticularexchange { get; set; }
 
         [DataMember]
         public string tcBranchcode { get; set; }
 
         [DataMember]
-        public string tnEntirebranch { get; set; }
+        public int tnEntirebranch { get; set; }
 
         [DataMember]
-        public string tnProductcode { get; set; }
+        public int tnProductcode { get; set; }
 
         [DataMember]
-        public string tnVoucherfilter { get; set; }
+        public int tnVoucherfilter { get; set; }
 
         [DataMember]
         public string tcExchangecode { get; set; }
@@ -29,13 +29,13 @@ namespace Model
         public string tcStartjvnumber { get; set; }
 
         [DataMember]
-        public string tdEnddate { get; set; }
+        public DateTime tdEnddate { get; set; }
 
         [DataMember]
-        public string tdStartdate { get; set; }
+        public DateTime tdStartdate { get; set; }
 
         [DataMember]
-        public string tnOnlySpecialjv { get; set; }
+        public int tnOnlySpecialjv { get; set; }
 
         [DataMember]
         public string tcEndjvnumber { get; set; }

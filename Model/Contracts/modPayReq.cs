@@ -11,10 +11,10 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string Token { get; set; }
+        public int Token { get; set; }
 
         [DataMember]
-        public string nSource { get; set; }
+        public int nSource { get; set; }
 
         [DataMember]
         public string BankAccNumber { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string PaymentMode { get; set; }
 
         [DataMember]
-        public string ReceivedAmt { get; set; }
+        public double ReceivedAmt { get; set; }
 
         [DataMember]
         public string cIfsccode { get; set; }

@@ -8,31 +8,31 @@ namespace Model
     public class modSMSDetailReportparam
     {
         [DataMember]
-        public string nEntireBranch { get; set; }
+        public int nEntireBranch { get; set; }
 
         [DataMember]
         public string CountMSgCode { get; set; }
 
         [DataMember]
-        public string nEntireClient { get; set; }
+        public int nEntireClient { get; set; }
 
         [DataMember]
-        public string nEntireFirm { get; set; }
+        public int nEntireFirm { get; set; }
 
         [DataMember]
-        public string nEntireMsg { get; set; }
+        public int nEntireMsg { get; set; }
 
         [DataMember]
-        public string nEntireregion { get; set; }
+        public int nEntireregion { get; set; }
 
         [DataMember]
-        public string nEntirezone { get; set; }
+        public int nEntirezone { get; set; }
 
         [DataMember]
-        public string FromDate { get; set; }
+        public DateTime FromDate { get; set; }
 
         [DataMember]
-        public string ToDate { get; set; }
+        public DateTime ToDate { get; set; }
 
         [DataMember]
         public string cFirm { get; set; }
@@ -41,7 +41,7 @@ namespace Model
         public string cMSgCode { get; set; }
 
         [DataMember]
-        public string OptOption { get; set; }
+        public int OptOption { get; set; }
 
         [DataMember]
         public string cFileName { get; set; }

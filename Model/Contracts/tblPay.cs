@@ -20,7 +20,7 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string PayReq { get; set; }
+        public double PayReq { get; set; }
 
         [DataMember]
         public string cIfsccode { get; set; }
@@ -38,16 +38,16 @@ namespace Model
         public string Fibsacct { get; set; }
 
         [DataMember]
-        public string Finamt { get; set; }
+        public sbyte Finamt { get; set; }
 
         [DataMember]
-        public string Finamt1 { get; set; }
+        public sbyte Finamt1 { get; set; }
 
         [DataMember]
-        public string Finamt2 { get; set; }
+        public sbyte Finamt2 { get; set; }
 
         [DataMember]
-        public string nSource { get; set; }
+        public int nSource { get; set; }
 
         [DataMember]
         public string CSTATUS { get; set; }
