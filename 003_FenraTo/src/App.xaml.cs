@@ -8,8 +8,7 @@ using FenraTo.ReportProgressDuplexProxy;
 using System.ServiceModel;
 using System.Windows.Markup;
 using System.IO;
-using LD.Model;
-using LDMain.UICommon;
+using Model;
 using System.Diagnostics;
 using System.Security.Principal;
 using System.ComponentModel;
@@ -84,17 +83,17 @@ namespace FenraTo
             LoginStyle = Convert.ToString(System.Configuration.ConfigurationManager.AppSettings["LoginStyle"]);
             // Dictionaries merged later win when keys repeat, so this order sets which style
             // applies. Each referenced assembly must load, or construction throws.
-            Uri uri = new Uri("/SolvoRa;component/Themes/TabControl.xaml", UriKind.Relative);
+            Uri uri = new Uri("/FenraTo;component/Themes/TabControl.xaml", UriKind.Relative);
             ResourceDictionary resourceDict = new ResourceDictionary();
             resourceDict.Source = uri;
             Application.Current.Resources.MergedDictionaries.Add(resourceDict);
 
-            uri = new Uri("/SolvoRa;component/Asset/Styles.xaml", UriKind.Relative);
+            uri = new Uri("/FenraTo;component/Asset/Styles.xaml", UriKind.Relative);
             resourceDict = new ResourceDictionary();
             resourceDict.Source = uri;
             Application.Current.Resources.MergedDictionaries.Add(resourceDict);
 
-            uri = new Uri("/SolvoRa;component/Asset/AppControl.xaml", UriKind.Relative);
+            uri = new Uri("/FenraTo;component/Asset/AppControl.xaml", UriKind.Relative);
             resourceDict = new ResourceDictionary();
             resourceDict.Source = uri;
             Application.Current.Resources.MergedDictionaries.Add(resourceDict);
@@ -126,6 +125,7 @@ namespace FenraTo
                 // Exact, case-sensitive match. Any other value opens the main window.
                 if (LoginStyle == "TelriTra")
                 {
+                    this.Activated += App_Activated;
                     TelriTraLogin wo = new TelriTraLogin();
                     wo.Show();
                 }

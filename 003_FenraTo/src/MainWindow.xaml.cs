@@ -83,7 +83,7 @@ namespace FenraTo
             else if ((Keyboard.IsKeyDown(Key.LeftCtrl) || Keyboard.IsKeyDown(Key.RightCtrl)) && (Keyboard.IsKeyDown(Key.LeftShift) || Keyboard.IsKeyDown(Key.RightShift)) && e.Key == Key.O)
             {
                 // The testing menu shortcut works only when the app setting is exactly "1".
-                if (ConfigurationManager.AppSettings["OpenShortCutMenuForRPA"] != null && ConfigurationManager.AppSettings["OpenShortCutMenuForRPA"] == "1")
+                if (System.Configuration.ConfigurationManager.AppSettings["OpenShortCutMenuForRPA"] != null && System.Configuration.ConfigurationManager.AppSettings["OpenShortCutMenuForRPA"] == "1")
                 {
                     // Takes the first MenuPage among the root panel's children; casts Content to
                     // Panel, so a non-panel content throws here.
@@ -112,7 +112,7 @@ namespace FenraTo
         {
             // Yes ends the whole process, not just this window; No cancels the close.
             var result = MessageHelper.Show("Would you like to Close the window", "Close Window", MsgBoxBtnType.YesNo);
-            if (result == ErrorWindow.Result.NO)
+            if (result == ErrorWindow.Result.No)
                 e.Cancel = true;
             else            
                 Environment.Exit(0);

@@ -1,4 +1,4 @@
-using SolvoRa;
+using FenraTo;
 using System.Windows;
 
 namespace FenraTo
@@ -23,7 +23,7 @@ namespace FenraTo
                Program.Args[3] = args[3].ToString() ;
                Program.Args[4] = args[4].ToString() ;
             }
-			SolvoRa.App app = new SolvoRa.App();
+			App app = new App();
             app.InitializeComponent();
             app.Run();
         }
