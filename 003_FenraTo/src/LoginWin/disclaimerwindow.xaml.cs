@@ -1,6 +1,6 @@
 using AppControls;
 using DevExpress.Xpf.RichEdit;
-using FenraTo.Model;
+using Model;
 using FenraTo.SystemSupportProxy;
 using System;
 using System.Windows;
