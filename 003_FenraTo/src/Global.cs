@@ -7,7 +7,6 @@ using TalteTra;
 using Model;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Grid;
-using LDMain.Classes;
 using DevExpress.Xpf.Controls;
 using AppControls;
 

@@ -17,7 +17,7 @@ using DevExpress.Xpf.Grid;
 using System.ServiceModel;
 using System.IO;
 using DevExpress.Data;
-using LDMain.WcfLogService;
+using Model;
 using System.Security.Cryptography.X509Certificates;
 using System.Windows.Threading;
 using System.Text;
@@ -130,7 +130,7 @@ namespace FenraTo
             // The login view is created in logout mode, so its own logout button is hidden to keep
             // the user from logging out again from the login screen.
             lop.LoginBox.btn_LogOut.Visibility = System.Windows.Visibility.Hidden; 
-            var grid = FenraTo.AppControls.MyMethods.FindChild<Grid>(lop, "LayoutRoot1");
+            var grid = AppControls.MyMethods.FindChild<Grid>(lop, "LayoutRoot1");
 
             lop.Background = new System.Windows.Media.SolidColorBrush(System.Windows.Media.Colors.Transparent);
             lop.PageStack.HorizontalAlignment = System.Windows.HorizontalAlignment.Left;
@@ -210,7 +210,7 @@ namespace FenraTo
         private void SendErrorMail()
         {
             StringBuilder lsbErrLog = new StringBuilder();
-            var lWrapper = new FenraTo.WcfLogService.Wrapper();
+            var lWrapper = new Wrapper();
             string lsFileContents=string.Empty;
             MemoryStream loMemErrHist= new MemoryStream();
             // The file name is built from the user id, for example Error_ABC.log in the Log folder

@@ -31,7 +31,6 @@ namespace FenraTo {
     using System.Windows.Resources;
     using Microsoft.CSharp;
     using System.ServiceModel;
-    using LD.DataService;
     using System.Windows.Interactivity;
     using DevExpress.Xpf.Core.Native;
     using System.Windows.Controls.Primitives;

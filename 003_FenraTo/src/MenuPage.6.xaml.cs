@@ -16,7 +16,6 @@ using System.Reflection;
 using AppControls;
 
 using FenraTo.SystemSupportProxy;
-using LDMain.CodeGenProxy;
 using System.IO;
 using DevExpress.Utils;
 using DevExpress.Xpf.Docking;
@@ -25,13 +24,11 @@ using DevExpress.Xpf.NavigationFramework;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Ribbon;
 using DevExpress.Xpf.WindowsUI;
-using LDMain.CloudData;
 using System.ComponentModel;
 using System.ServiceModel;
 using DevExpress.Xpf.Navigation;
 using FenraTo.DayToDayProxy;
 using FenraTo.QuanevoData.ClientwiseDetails;
-using AppControls.MyMessage;
 
 namespace FenraTo
 {

@@ -26,7 +26,6 @@ using AppControls;
 using FenraTo.AddonProxy;
 using Model;
 using TalteTra;
-using LDMain.Reports;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.GridData;
 using DevExpress.Xpf.RichEdit;

@@ -20,12 +20,10 @@ using DevExpress.Xpf.Docking.Base;
 using DevExpress.Xpf.Docking.VisualElements;
 using DevExpress.Xpf.Core.ReflectionExtensions;
 using System.Windows.Media.Imaging;
-using Helper;
 using System.ServiceModel;
 using Model.LDShortcut.Controls;
 using DevExpress.XtraPrinting;
 using Model.LDShortcut;
-using MasterSetup.Document;
 
 namespace FenraTo
 {
@@ -73,6 +71,7 @@ namespace FenraTo
 
         private Storyboard ShowSettingPanel;
         private Storyboard HideSettingPanel;
+        private bool IsSettingPanelOpen = false;
         private DocumentPanel ClosingDocumentPanel = null;
         /// <summary>
         /// The timer ticks every 8 seconds. It is only created here and does not start on its own.

@@ -4,8 +4,6 @@ using FenraTo.DuplexProxy;
 using System.ServiceModel;
 using System.Net;
 using Model;
-using SolvoRa.Helpers.VBHelpers;
-using PdfExportProxy;
 using System.Windows;
 namespace FenraTo
 {
