@@ -59,7 +59,7 @@ namespace FenraTo
                 pathInApplication = pathInApplication.Substring(1);
             }
 
-            return new System.Windows.Media.Imaging.BitmapImage(new Uri(@"pack://application:,,,/SolvoRa;component/" + pathInApplication,UriKind.Absolute));
+            return new System.Windows.Media.Imaging.BitmapImage(new Uri(@"pack://application:,,,/FenraTo;component/" + pathInApplication,UriKind.Absolute));
         }
 
 
