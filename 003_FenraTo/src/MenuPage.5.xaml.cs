@@ -14,14 +14,12 @@ using AppControls;
 using FenraTo.Common;
 using DevExpress.Xpf.Printing.DataNodes;
 using DevExpress.Xpf.Ribbon;
-using Model.Transaction;
 using DevExpress.Xpf.LayoutControl;
 using Model.Login;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Docking.Base;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.NavBar;
-using Model.MasterHelp;
 using Model;
 using System.Windows.Threading;
 using DevExpress.Xpf.Editors;
@@ -41,8 +39,6 @@ using DevExpress.CodeParser;
 using System.Security.Cryptography;
 using System.Windows.Media.Effects;
 using DevExpress.Xpf.Core.Themes;
-using Model.Browser;
-using Model.Master;
 namespace FenraTo
 {
     public partial class MenuPage : UserControl

@@ -9,7 +9,6 @@ using System.Windows.Input;
 using DevExpress.Xpf.Core;
 using System.Windows.Data;
 using System.Windows.Media;
-using Model.Helper;
 using AppControls;
 using System.Windows.Threading;
 using System.Diagnostics;
@@ -21,9 +20,7 @@ using DevExpress.Xpf.Docking.VisualElements;
 using DevExpress.Xpf.Core.ReflectionExtensions;
 using System.Windows.Media.Imaging;
 using System.ServiceModel;
-using Model.LDShortcut.Controls;
 using DevExpress.XtraPrinting;
-using Model.LDShortcut;
 
 namespace FenraTo
 {

@@ -6,7 +6,7 @@ using System.Linq;
 using System.Windows;
 using AppControls;
 using DevExpress.Xpf.Controls;
-using Helpers;
+using AppControls.Helpers;
 using Microsoft.Win32;
 using Model;
 using DevExpress.Xpf.Printing;
