@@ -148,6 +148,13 @@ namespace FenraTo
                 _Timer.Interval = TimeSpan.FromSeconds(1);
                 _Timer.Tick += (s, e) =>
                 {
+                    // Idle seconds against the server's session limit; mouse and keys reset the
+                    // count. At the limit the user is logged out once.
+                    if (SessionLimit > 0 && ++SessionTime >= SessionLimit)
+                    {
+                        _Timer.Stop();
+                        SessionOut();
+                    }
                 };
                  
             }
