@@ -317,7 +317,7 @@ namespace FenraTo
                 _riskdefaultset = null;
                 IsLoading = false;
             }
-            else if (csd == ErrorWindow.Result.NO) 
+            else if (csd == ErrorWindow.Result.No) 
             {
                 new CommonAsyncMethods().DeleteeDefSetting(tcOption.Substring(2)); 
             }

@@ -12,9 +12,9 @@ namespace FenraTo
     {
         /// <summary>
         /// Resets Top and Left to 0 before centring so that a popup opened more than once always
-        /// starts from the same origin. The LayoutControl argument is not read here.
+        /// starts from the same origin. The LayoutControl argument is not read here, and may be left out.
         /// </summary>
-        public static void Show(DXWindow dxWindow, LayoutControl layOutMain)
+        public static void Show(DXWindow dxWindow, LayoutControl layOutMain = null)
         {
             //Fix for Resizable DevExpress Popup Windows Value>=0 <=Affix
             dxWindow.Top = 0;
