@@ -1,6 +1,5 @@
 using System;
 using System.Data;
-using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
@@ -112,7 +111,10 @@ namespace FenraTo
             CurrentUser.DuplexEnable = e.DuplexEnable;
 
             LoginBox.TextUserName.Text = app.gcUserid;
-            LoginBox.Cbo_FinYear.ItemsSource = mFirms.AsEnumerable().Select(r => Convert.ToString(r["FinancialYear"])).Distinct().OrderByDescending(y => y).ToList();
+            // One entry per financial year of the firms, the latest first.
+            DataTable loYears = new DataView(mFirms, string.Empty, "FinancialYear DESC", DataViewRowState.CurrentRows).ToTable(true, "FinancialYear");
+            LoginBox.Cbo_FinYear.DisplayMember = LoginBox.Cbo_FinYear.ValueMember = "FinancialYear";
+            LoginBox.Cbo_FinYear.ItemsSource = loYears.DefaultView;
             LoginBox.Cbo_FinYear.SelectedIndex = 0;
 
             if (mIsRelogin)
