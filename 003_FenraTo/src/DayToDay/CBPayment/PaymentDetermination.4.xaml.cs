@@ -27,43 +27,6 @@ namespace FenraTo.DayToDay.CBPayment
     public partial class PaymentDetermination : BaseControl
     {
 
-        string p_Error = string.Empty;
-        String lcXmlFileName = string.Empty;
-        private Service1Client loSvc1;
-        private App app;
-        string lcExchangecode = string.Empty;
-        string lcFirmcode = string.Empty;
-        string tcClientcode = string.Empty;
-        string tcClientname = string.Empty;
-        string tcBranchcode = string.Empty;
-        string tcDatacriteria = string.Empty;
-        string tcDbfalias = string.Empty;
-        string tcBackend = string.Empty;
-
-
-        string tcExchangeFilter = string.Empty;
-        string lcIudsstring = string.Empty;
-        string lcCudsstring = string.Empty;
-        String lcFirmstring = string.Empty;
-        String lcFileName = string.Empty;
-
-        MarZoom loMarZoom;
-        IList IlstCboFirm;
-        string lcFinancialPos;
-        string lcTaxes;
-        string lcTotalOSSettlement;
-        string lcTotalPCSpanTotal;
-        string lcTotalNetValue;
-
-        /// <summary>
-        /// Rebuilt by each helper call; the completed handler declares a local of the same name
-        /// that hides this field.
-        /// </summary>
-        List<object> loResult;
-        MemoryStream lcStream;
-        StreamReader lcStreamReader;
-
-        List<MarRiskMonitor.tblNetstock> loNetStock;
 
 
         /// <summary>

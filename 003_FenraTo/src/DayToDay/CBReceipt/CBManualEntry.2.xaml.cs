@@ -22,23 +22,6 @@ namespace FenraTo.DayToDay.CBReceipt
     /// </summary>
     public partial class CBManualEntry : BaseControl
     {
-        #region PrivatdVariable
-        int lnCorrelate = 0, lnSeries = 0;
-        DateTime ldLockDate = new DateTime();
-        ObservableCollection<CashBankFillGrid> loBrowse22;
-        string lcSeriesBrCode; string lcString = string.Empty; bool lcErrorOccured; private string lcMode = null; string lcCode;
-        bool lShowDtls;  private int EditRowMaxNo = 0; bool ThirdpartychqAccept;
-        #endregion
-
-        #region Initialization
-        App app = null;
-        private Uploader objUploader = null;
-
-        string ScanChqFileName;
-
-
-        #endregion
-
         #region Function
         /// <summary>
         /// Enables or disables the header fields together. Mode and exchange become read-only

@@ -21,21 +21,6 @@ namespace FenraTo.DayToDay.CBReceipt
 
     public partial class CBManualEntry : AppControls.BaseControl
     {
-        private int lnCorrelate;
-        private ObservableCollection<CashBankFillGrid> loBrowse22;
-        private string lcMode;
-        private bool Add;
-        private bool Delete;
-        private bool lShowDtls;
-        private bool ReconcileEntry;
-        private int nImportFrom = 0;
-        private List<Model.BankDetails> BankNameSC = new List<Model.BankDetails>();
-        private DayToDayServiceClient loWebSrv = null;
-        private bool CellValChanged;
-        private bool ThirdpartychqAccept;
-        private bool ZoomFlag;
-        private bool VouIncFirst;
-
         #region AddRowItem_ItemClick
         private void addRowItem_ItemClick(object sender, ItemClickEventArgs e)
         {

@@ -39,35 +39,6 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
 {
     public partial class NBFCtoPOA : BaseControl, IBaseControl
     {
-        #region Class Variable
-
-        Uploader objUploader;
-        MainReportsServiceClient loMainWebSrv2;
-        MISReportsServiceClient mclient;
-
-        private AddonServiceClient mOptionHistory;
-        private ComboBoxSource lstOpnType;
-
-        List<GetBenMaster> _Benid;
-
-        DayToDayServiceClient _proxyday;
-        bool SortingFlag = false;
-
-        private List<getSettlementMaster> _ListFilled;
-        private MainReportsServiceClient loMainWebSrv;
-        private int _TotalCount;
-        private List<getSettlementMaster> lstStlemntMstr;
-        private List<getSettlementMaster> lstStlemntMstr2;
-        private GetBenMaster selectditem;
-        private List<ExchMargPledg> loExchMargPl;
-        string FormType = string.Empty;
-        private modNBFCtoPOAparam param { get; set; }
-
-        bool tlProductwiseentry = false;
-        bool tlSaveRole = false;
-        Int32 tnTrfProduct;
-        DateTime ldTranDate;
-        #endregion
 
 
         /// <summary>

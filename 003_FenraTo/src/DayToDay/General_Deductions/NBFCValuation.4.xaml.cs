@@ -410,17 +410,5 @@ namespace FenraTo.DayToDay.General_Deductions
 				}
 			}
 		}
-
-		private void grVwStrikePrice_CellValueChanged(object sender, DevExpress.Xpf.Grid.CellValueChangedEventArgs e)
-		{
-		}
-
-		private void grVwStrikePrice_KeyUp(object sender, System.Windows.Input.KeyEventArgs e)
-		{
-		}
-
-		private void grVwSebiMTF_CellValueChanged(object sender, DevExpress.Xpf.Grid.CellValueChangedEventArgs e)
-		{
-		}
 	}
 }

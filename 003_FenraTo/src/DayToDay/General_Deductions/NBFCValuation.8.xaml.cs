@@ -303,73 +303,6 @@ namespace FenraTo.DayToDay.General_Deductions
                 varClient.setSebiMtfAsync(objSrvParam);
 
         }
-       
-      
-        /// <summary>
-        /// Handles the Click event of the btnUDS control.
-        /// </summary>
-        /// <param name="sender">The source of the event.</param>
-        /// <param name="e">The <see cref="System.EventArgs"/> instance containing the event data.</param>
-        private void btnUDS_Click(object sender, RoutedEventArgs e)
-        {
-            // The button stays disabled while a request is pending. Every early return and the
-            // catch re-enable it.
-            btnUDS.IsEnabled = false;
-            try
-            {
-                // These two criteria do not accept UDS items, so the request is refused before any
-                // service call.
-                if ((cboSelectionCriteria.Text.ToString() == "Margin Committed Previous Day Deficit") || (cboSelectionCriteria.Text.ToString() == "Margin Committed"))
-                {
-                    {
-                        MessageBox.Show("No UDS item to be added in this selection");
-                        btnUDS.IsEnabled = true;
-                        return;
-                    }
-                }
-                // A booktype is needed because it is copied into General.StrBookCode below.
-                if (cboExchangeBooktype.Text == "")
-                {
-                    MessageBox.Show("Please Specify Exchange Booktype");
-                    btnUDS.IsEnabled = true;
-                    return;
-                }
-
-                String LS_ScripCode = (leScrip.Text);
-
-                // With no scrip chosen, the button is re-enabled and the method returns silently.
-                if (LS_ScripCode.Equals("")) 
-                {
-                    btnUDS.IsEnabled = true;
-                    return;
-                }
-
-                DateTime LDT_UDSFromDate = this.dtxtTransactionDate.DateTime.Date;
-                DateTime LDT_UDSToDate = this.dtTransaction.DateTime.Date;
-
-                // The booktype is stored in shared General state, so other screens read the last
-                // value set here.
-                General.StrBookCode = cboExchangeBooktype.EditValue.ToString();
-
-              
-                leScrip.Text = (LS_ScripCode);
-                LDServiceCLient client = new LDServiceCLient();
-                ServiceParameters s = new ServiceParameters();
-
-                // The UDS range runs from the transaction-date box to the as-on transaction date.
-                s.UDS1 = this.dtxtTransactionDate.DateTime.Date;
-                s.UDS2 = this.dtTransaction.DateTime.Date;
-               
-                s.Exch = this["Exch"].ToString();
-                client.getUDSAdhocCompleted += new System.EventHandler<FenraTo.DayToDayProxy.getUDSAdhocCompletedEventArgs>(client_getUDSAdhocCompleted);
-                client.getUDSAdhocAsync(s);
-            }
-            catch (Exception ex)
-            {
-                // Failures are swallowed here. Only the button state is restored.
-                btnUDS.IsEnabled = true;
-            }
-        }
         #endregion ==========> End of Methods ===========>
 
         #region===> Events(Controls) ===>
@@ -382,29 +315,6 @@ namespace FenraTo.DayToDay.General_Deductions
         void leScrip_LostFocus(object sender, DevExpress.Xpf.Editors.Validation.ValidateEventArgs e)
         {
             leScrip.ToolTip = e.DisplayText;
-        }
-
-        /// <summary>
-        /// Handles the LostFocus event of the ntxtBonusMulti control.
-        /// </summary>
-        /// <param name="sender">The source of the event.</param>
-        /// <param name="e">The <see cref="System.Windows.RoutedEventArgs"/> instance containing the event data.</param>
-        void ntxtBonusMulti_LostFocus(object sender, RoutedEventArgs e)
-        {
-            // Nothing is recalculated when the user validation fails.
-            if (!UserValidate()) return;
-            // The tooltip text "Valid value" is what marks the input as accepted. Any other text
-            // returns focus to the control.
-            if (!this.ToolTip.ToString().Equals("Valid value"))
-            {
-                this.Focus();
-            }
-            else
-            {
-                // Reduction is the bonus multiplier plus the futures hawala rate. For example, 1.5
-                // and 0.25 give 1.75.
-                this.ntxtReduction.EditValue = Convert.ToDecimal(this.ntxtBonusMulti.EditValue) + Convert.ToDecimal(this.ntxtFutHawalaRt.EditValue);
-            }
         }
 
         /// <summary>
@@ -523,100 +433,6 @@ namespace FenraTo.DayToDay.General_Deductions
                     grVwSebiMTF.SetCellValue(e.RowHandle, "ClientCode", a.UcCode.ToString());
                     grVwSebiMTF.SetCellValue(e.RowHandle, "ClientName", "");
                 }
-            }
-        }
-
-        /// <summary>
-        /// Handles the KeyUp event of the grVwSebiMTF control.
-        /// </summary>
-        /// <param name="sender">The source of the event.</param>
-        /// <param name="e">The <see cref="System.Windows.Input.KeyEventArgs"/> instance containing the event data.</param>
-        void grVwSebiMTF_KeyUp(object sender, KeyEventArgs e)
-        {
-            if (e.Key == Key.Delete)
-            {
-                Int32 _RowId = (grVwSebiMTF.GetFocusedRowHandle());
-                // The same renumbering as in the strike grid is applied after a delete.
-                grVwSebiMTF.DeleteRow(_RowId);
-
-                int i = 0;
-                foreach (object Candidates in grdSebiMTF.ItemsSource)
-                {
-                    grVwSebiMTF.SetCellValue(i, 0, i + 1);
-                    i = i + 1;
-                }
-            }
-            else if (e.Key == Key.Insert)
-            {
-                Int32 _actRow = (grVwSebiMTF.GetFocusedRowHandle());
-
-                dynamic row = grVwSebiMTF.DataController.CurrentItem;
-
-                int i = 1;
-
-                foreach (dynamic item in grdSebiMTF.ItemsSource)
-                {
-                    // The same rule as in the strike grid applies: the loop stops at the item just
-                    // after the focused handle.
-                    if (i > _actRow)
-                    {
-                        row = grVwSebiMTF.DataController.AddNewRow();
-                        grVwSebiMTF.DataController.CurrentItem = item;
-                        break;
-                    }
-                    i = i + 1;
-                }
-
-                row = grVwSebiMTF.DataControl.CurrentItem as dynamic;
-
-                // Focus goes back to the matching UcCode, and the lender code column is selected
-                // for entry.
-                grVwSebiMTF.FocusedRowHandle = grVwSebiMTF.DataController.FindRowByValue("UcCode", row.UcCode);
-                grVwSebiMTF.FocusedColumn = gcLenderCode;
-
-
-                i = 0;
-                foreach (object Candidates in grdSebiMTF.ItemsSource)
-                {
-                    grVwSebiMTF.SetCellValue(i, 0, i + 1);
-                    i = i + 1;
-                }
-            }
-        }
-
-        /// <summary>
-        /// Handles the Click event of the DateSearchClick_Click control.
-        /// </summary>
-        /// <param name="sender">The source of the event.</param>
-        /// <param name="e">The <see cref="System.Windows.RoutedEventArgs"/> instance containing the event data.</param>
-        private void DateSearchClick_Click(object sender, RoutedEventArgs e)
-        {
-            DateSearch dlg = new DateSearch();
-            dlg.Owner = Window.GetWindow(this);
-            dlg.ShowInTaskbar = false;
-            dlg.WindowStartupLocation = WindowStartupLocation.CenterOwner;
-            if (dlg.ShowDialog() == true)
-            {
-                // A new market date clears the displayed total funds, since the total was computed
-                // for another date.
-                dtMktDt.EditValue = General.DateFrom; txtTotalFunds.Text = "";
-            }
-        }
-        /// <summary>
-        /// Handles the Click event of the DateSearchClick_Click2 control.
-        /// </summary>
-        /// <param name="sender">The source of the event.</param>
-        /// <param name="e">The <see cref="System.Windows.RoutedEventArgs"/> instance containing the event data.</param>
-        private void DateSearchClick_Click2(object sender, RoutedEventArgs e)
-        {
-            DateSearch dlg = new DateSearch();
-            dlg.Owner = Window.GetWindow(this);
-            dlg.ShowInTaskbar = false;
-            dlg.WindowStartupLocation = WindowStartupLocation.CenterOwner;
-            if (dlg.ShowDialog() == true)
-            {
-                // A new transaction date also clears the total funds.
-                dtTransaction.EditValue = General.DateFrom; txtTotalFunds.Text = "";
             }
         }
 

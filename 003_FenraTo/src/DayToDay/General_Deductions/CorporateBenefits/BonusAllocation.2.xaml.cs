@@ -34,14 +34,6 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
 {
     public partial class BonusAllocation : BaseControl, IBaseControl
     {
-        List<BonusallocationSC> _Maincllist;
-        List<ScripDataSC> _ImportScripcode;
-        List<LiquidBeesSc> _ImportLiqScrip;
-        List<BonusallocationSC> _Benidlist, _TranBooktype, _POATranBooktype;
-        string tcOption;
-        AddonServiceClient mOptionHistory;
-        bool lbScripimport;
-
         private void ImportClick()
         {
             try
