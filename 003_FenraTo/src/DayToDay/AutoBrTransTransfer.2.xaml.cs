@@ -9,7 +9,6 @@ using System.Reflection;
 using TalteTra;
 using FenraTo.DayToDayProxy;
 using System.Data.SqlClient;
-using LDMain.ErrorWindow;
 using FenraTo.MainReportProxy;
 using System.Xml.Serialization;
 using System.Globalization;

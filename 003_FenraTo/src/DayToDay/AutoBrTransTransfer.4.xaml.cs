@@ -1,8 +1,6 @@
 using AppControls;
 using DevExpress.Xpf.Grid;
-using LDAddon.Properties;
 using FenraTo.DayToDayProxy;
-using LDMain.LDAddonCommon;
 using FenraTo.MainReportProxy;
 using FenraTo.MasterProxy;
 using Microsoft.VisualBasic;
@@ -17,7 +15,6 @@ using System.Windows.Documents;
 using System.Windows.Ink;
 using System.Windows.Media.Animation;
 using System.Linq.Expressions;
-using SolvoRa.Properties;
 
 namespace FenraTo.DayToDay
 {

@@ -1,5 +1,4 @@
 using AppControls;
-using LDMain.DayTrans;
 using System;
 using System.Data;
 using System.Linq;

@@ -8,12 +8,8 @@ using System.Windows.Data;
 using System.Windows.Documents;
 using System.Windows.Input;
 using System.Windows.Media;
-using LDMain.RmngbookProxy;
-using AppControls.Configuration;
-using Helpers;
 using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;
-using LDAddon.bll;
 using Model;
 using System.Windows.Markup;
 

@@ -2,11 +2,10 @@ namespace FenraTo.DayToDay {
     using AppControls;
     using DevExpress.Xpf.Controls;
     using Model;
-    using LDErrorWriter;
+    using FenraTo.LDErrorWriter;
     using FenraTo.DayToDayProxy;
     using FenraTo.MainReportProxy;
     using Microsoft.Win32;
-    using ServerSerialization;
     using System;
     using System.Collections.Generic;
     using System.IO;
@@ -166,7 +165,7 @@ namespace FenraTo.DayToDay {
                 }
             } catch (Exception ex) {
                 this.IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 

@@ -826,7 +826,7 @@ namespace FenraTo.DayToDay
 				return;
 			}
 			this._contentLoaded = true;
-			Uri resourceLocator = new Uri("/SolvoRa;component/daytoday/enamdatamig.xaml", UriKind.Relative);
+			Uri resourceLocator = new Uri("/FenraTo;component/daytoday/enamdatamig.xaml", UriKind.Relative);
 			System.Windows.Application.LoadComponent(this, resourceLocator);
 		}
 

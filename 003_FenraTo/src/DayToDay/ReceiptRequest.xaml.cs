@@ -19,7 +19,7 @@ using System.Windows.Controls;
 using System.ComponentModel;
 using FenraTo.MasterProxy;
 using DevExpress.Xpf.Editors.Settings;
-using DevExpress.Xpf.Editors; 
+using DevExpress.Xpf.Editors;
 using FenraTo.LDErrorWriter;
 using System.Reflection;
 using FenraTo.Common;

@@ -9,7 +9,6 @@ using System.Windows.Input;
 using System.Windows.Media.Animation;
 using AppControls;
 using Model;
-using SolvoRa.Report;
 using FenraTo.CustomControl;
 using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;

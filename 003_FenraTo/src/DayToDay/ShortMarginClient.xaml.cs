@@ -7,8 +7,7 @@ using TalteTra;
 using FenraTo.AddonProxy;
 using FenraTo.DayToDayProxy;
 using Model;
-using System.Globalization; 
-using LDMain.LDClientValidate;
+using System.Globalization;
 using System.ServiceModel;
 
 namespace FenraTo.DayToDay

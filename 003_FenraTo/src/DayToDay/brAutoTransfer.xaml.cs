@@ -21,7 +21,6 @@ using System.Linq.Expressions;
 using DevExpress.Xpf.Printing;
 using System.Globalization;
 using System.ServiceModel;
-using LDMain.KMServiceProxy;
 #endregion Using
 
 

@@ -1,5 +1,5 @@
 using AppControls;
-using LD.Model;
+using Model;
 using TalteTra;
 using DevExpress.Xpf.Grid;
 using System;
@@ -17,7 +17,6 @@ using DevExpress.Xpf.Editors;
 using Model;
 using FenraTo;
 using FenraTo.LDErrorWriter;
-using LDMain.DataBaseCntrl;
 using System.IO;
 
 namespace FenraTo.DayToDay

@@ -14,7 +14,6 @@ using DevExpress.Xpf.Editors.Validation.Native;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
 using Model;
-using LDAddon.Helpers;
 using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MISReportProxy;

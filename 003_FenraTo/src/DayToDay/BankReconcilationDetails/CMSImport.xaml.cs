@@ -14,8 +14,6 @@ using FenraTo.DayToDayProxy;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Controls;
 using FenraTo.DayToDay.BankReconcilationDetails;
-using Report = SolvoRa.Report;
-using FenraTo.LDMException;
 using Microsoft.Win32;
 using System.IO;
 using FenraTo.UtilityServiceProxy;

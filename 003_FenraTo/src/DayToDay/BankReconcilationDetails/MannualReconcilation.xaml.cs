@@ -3,7 +3,7 @@ using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
 using TalteTra;
-using LD.Model;
+using Model;
 using SolvoRa;
 using FenraTo.AddonProxy;
 using FenraTo.DayToDayProxy;

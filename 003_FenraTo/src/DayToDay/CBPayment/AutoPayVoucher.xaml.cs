@@ -17,7 +17,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
-using LDAddon.bll;
 using FenraTo.Import;
 using Model;
 using TalteTra;

@@ -9,7 +9,6 @@ using System.Collections.ObjectModel;
 using System.Reflection;
 using Model;
 using System.Windows.Controls;
-using Helpers;
 using System.Globalization;
 using DevExpress.Xpf.Controls;
 using System.Linq;
@@ -43,7 +42,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception loEx)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -121,7 +120,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception loEx)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -155,7 +154,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception loEx)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 // When an exception is caught this returns false, which lets the save go ahead.
                 return false;
             }
@@ -462,7 +461,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception loEx)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -495,7 +494,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception loEx)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -636,7 +635,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception loEx)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -662,7 +661,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception loEx)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -695,7 +694,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception loEx)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
 
         }
@@ -732,7 +731,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception loEx)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
     }

@@ -11,19 +11,15 @@ using System.Windows.Controls;
 using Model;
 using FenraTo.LDErrorWriter;
 using System.Xml.Serialization;
-using LDAddon.bll;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Editors.Validation.Native;
 using DevExpress.Xpf.Editors;
-using LDGLobal;
 using System.Globalization;
 using TalteTra;
 using System.Windows.Documents;
 using Microsoft.Win32;
-using Prop = LDAddon.bll.PropDoc;
 using System.Windows.Interactivity;
-using LDExceLib;
 using System.Windows.Markup;
 
 namespace FenraTo.DayToDay.CBPayment

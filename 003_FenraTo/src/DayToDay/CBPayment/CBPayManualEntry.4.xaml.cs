@@ -315,7 +315,7 @@ namespace FenraTo.DayToDay.CBPayment
       catch (Exception ex)
       {
         this.IsLoading = false;
-        FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+        FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
       }
     }
 
@@ -344,7 +344,7 @@ namespace FenraTo.DayToDay.CBPayment
       }
       catch (Exception ex)
       {
-        FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+        FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
         return false;
       }
     }
@@ -389,7 +389,7 @@ namespace FenraTo.DayToDay.CBPayment
       }
       catch (Exception ex)
       {
-        FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+        FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
       }
     }
 

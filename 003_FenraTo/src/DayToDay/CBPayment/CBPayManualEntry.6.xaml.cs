@@ -3,11 +3,9 @@ using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Editors.Validation.Native;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using LD.Permissions;
-using AldeRia.bll.ModelDal;
 using FenraTo.AddonProxy;
 using FenraTo.DayToDayProxy;
-using FenraTo.EvnoNia;
+using FenraTo.LDErrorWriter;
 using Model;
 using System;
 using System.Collections.Generic;
@@ -16,7 +14,6 @@ using System.Linq;
 using System.Reflection;
 using System.Windows;
 using System.Windows.Controls;
-using FenraTo.MasterGridProxy;
 using System.Diagnostics;
 using System.ComponentModel;
 using DevExpress.Xpf.Editors;
@@ -24,7 +21,6 @@ using System.ServiceModel;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Editors.Settings;
 using System.Windows.Media.Animation;
-using FenraTo.Utils;
 using System.Windows.Threading;
 
 namespace FenraTo.DayToDay.CBPayment
@@ -236,7 +232,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -306,7 +302,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -353,7 +349,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -367,7 +363,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

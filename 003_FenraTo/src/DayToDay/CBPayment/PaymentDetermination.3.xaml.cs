@@ -23,7 +23,6 @@ using DevExpress.Xpf.Grid;
 using System.Windows.Controls;
 using System.Data;
 using DevExpress.Data.Linq;
-using AppControls.ExtendedControls;
 
 namespace FenraTo.DayToDay.CBPayment
 {

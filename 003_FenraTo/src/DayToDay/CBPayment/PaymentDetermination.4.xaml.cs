@@ -18,7 +18,6 @@ using System.Linq;
 using System.Xml.Linq;
 
 using TalteTra;
-using LDAddon.bll;
 using System.Globalization;
 
 

@@ -1,13 +1,5 @@
 using AppControls;
-using WELVAVEX.Model;
-using WELVAVEX.Queries;
-using WELVAVEX.Report.Source.Measurements;
-using SolvoRa.Classes.Interface;
-using SolvoRa.DayToDay.CashManagement;
-using SolvoRa.SJCL;
-using LDMain.BusinessObject;
-using LDMain.BusinessObject.CentralBank;
-using LDMain.ComponentEditors;
+using Model;
 using FenraTo.LDErrorWriter;
 using Model;
 using System;
@@ -18,7 +10,6 @@ using System.IO;
 using System.Xml;
 using System.Xml.Linq;
 using System.ServiceModel;
-using WELVAVEX.Model.Medium;
 
 namespace FenraTo.DayToDay.CBPayment
 {
@@ -78,7 +69,7 @@ namespace FenraTo.DayToDay.CBPayment
             {
                 // Every failure, whether from unzipping, XML loading, a cast or a filter, is
                 // logged under this method's name and swallowed.
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 // The loading flag is cleared and controls are re-enabled only on failure. On
                 // success the caller is left to do both.
                 base.IsLoading = false;
@@ -127,7 +118,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception lcEx)
             {
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 EnableDisable(true);
                 return null;
@@ -162,7 +153,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception lcEx)
             {
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 EnableDisable(true);
                 return null;
@@ -201,7 +192,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception lcEx)
             {
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 EnableDisable(true);
                 return null;
@@ -248,7 +239,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception lcEx)
             {
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 EnableDisable(true);
                 return null;
@@ -286,7 +277,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception lcEx)
             {
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 EnableDisable(true);
                 return null;
@@ -325,7 +316,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception lcEx)
             {
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 EnableDisable(true);
                 return null;
@@ -367,7 +358,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception lcEx)
             {
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 EnableDisable(true);
                 return null;
@@ -410,7 +401,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception lcEx)
             {
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 EnableDisable(true);
                 return null;
@@ -466,7 +457,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception lcEx)
             {
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 EnableDisable(true);
                 return null;
@@ -515,7 +506,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception lcEx)
             {
-                LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lcEx.Message, lcEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 EnableDisable(true);
                 return null;

@@ -11,8 +11,6 @@ using FenraTo.LDErrorWriter;
 using System.ComponentModel;
 using System.IO;
 using Model;
-using LDMain.CSCommon;
-using LDMain.CSHelper;
 using System.Windows;
 using System.Windows.Documents;
 using System.Drawing.Printing;
@@ -24,7 +22,6 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf;
 using DevExpress.Xpf.Layout.Core;
 using TalteTra;
-using MarRiskMonitor;
 
 #endregion
 

@@ -16,16 +16,10 @@ using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.LayoutControl;
-using GlobalScripts;
-using LD.Model;
-using FenraTo.AccountModuleService;
+using Model;
 using FenraTo.ServiceReference1;
-using FenraTo.SettingsModuleService;
-using FenraTo.TransactionsModuleService;
 using FenraTo.DayToDayProxy;
-using FenraTo.Design;
 using DevExpress.XtraReports.Wizards.Runtime;
-using FenraTo.DayToDay.MDPForm;
 
 #endregion
 
@@ -341,7 +335,7 @@ namespace FenraTo.DayToDay.CBPayment
                 return;
             }
             _contentLoaded = true;
-            System.Uri resourceLocater = new System.Uri("/SolvoRa;component/daytoday/cbpayment/paymentdetermination.xaml", System.UriKind.Relative);
+            System.Uri resourceLocater = new System.Uri("/FenraTo;component/daytoday/cbpayment/paymentdetermination.xaml", System.UriKind.Relative);
             System.Windows.Application.LoadComponent(this, resourceLocater);
         }
 

@@ -9,7 +9,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Threading;
 using AppControls;
-using AppControls.Class;
 using DevExpress.Printing;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Core;
@@ -18,18 +17,13 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using WELVAVEX.Model;
 using Model;
-using LDMain.ClientDeal;
+using Model;
 using FenraTo.DayToDayProxy;
 using FenraTo.Import;
-using LDMain.LDAddOnErrorWriter;
 using FenraTo.MainReport.ChequePrintout;
 using FenraTo.MISReportProxy;
-using LDMain.PostService;
-using LDMain.Reports;
-using LDMain.Reports.DayToDay;
-using bllBase = SolvoRa.ModProperty.LDAddonSetting;
+using bllBase = FenraTo.bllBase;
 
 namespace FenraTo.DayToDay.CBPayment
 {

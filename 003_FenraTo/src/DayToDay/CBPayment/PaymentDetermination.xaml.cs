@@ -7,28 +7,13 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using TalteTra;
 using FenraTo.AddonProxy;
-using FenraTo.DataAccess.Proxy.Addon;
-using FenraTo.DayToDay.GlobalSettle;
 using FenraTo.DayToDay.HoldingTransactionCharges;
 using FenraTo.DayToDayProxy;
-using FenraTo.DayToDayProxy.QProxy;
-using FenraTo.DayToDayProxy.WProxy;
-using FenraTo.GenericControls;
-using FenraTo.GenericControls.IImpl;
 using FenraTo.Import;
 using FenraTo.LDErrorWriter;
-using FenraTo.MasterEntry;
-using FenraTo.MasterEntry.Firmdetails;
-using FenraTo.MastZoom;
 using FenraTo.MISReportProxy;
 using FenraTo.MISReports;
-using FenraTo.Proxy;
-using FenraTo.Reports;
-using FenraTo.ReportViewerWin;
-using FenraTo.RiskMonitor;
 using FenraTo.ServiceReference1;
-using FenraTo.WCFProxy;
-using FenraTo.Zoom;
 using Model;
 using System;
 using System.Collections;
@@ -40,20 +25,11 @@ using System.ServiceModel;
 using System.Windows;
 using System.Windows.Controls;
 
-using FenraTo.MarRiskMonitor.MarginSingle;
 using FenraTo.QuanevoData;
-using FenraTo.Utilities;
-using FenraTo.Provider;
-using FenraTo.Booting.Authentication;
-using FenraTo.FileProcessor;
 
-using Credential = FenraTo.Utilities.MessageBoxWindows.Credential;
-using LDReport = TalteTra.LDReport;
 using System.ServiceModel.Channels;
 using System.Windows.Markup;
 
-using FenraTo.QuanevoData.Excel;
-using FenraTo.EReports.ErmisReport;
 
 namespace FenraTo.DayToDay.CBPayment
 {

@@ -1,6 +1,5 @@
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
-using LD.Addon;
 using System;
 using System.Collections.Generic;
 using System.Windows;

@@ -16,8 +16,6 @@ using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Bars;
 using System.Collections.Generic;
-using AldeRia.Report.CashBook;
-using AldeRia.DisplayControls;
 using DevExpress.Xpf.Controls;
 using System.Reflection;
 using System.IO;
@@ -174,7 +172,7 @@ namespace FenraTo.DayToDay.CBReceipt
             }
             catch (Exception exp)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -215,7 +213,7 @@ namespace FenraTo.DayToDay.CBReceipt
             }
             catch (Exception e)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -242,7 +240,7 @@ namespace FenraTo.DayToDay.CBReceipt
             }
             catch (Exception e)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -271,7 +269,7 @@ namespace FenraTo.DayToDay.CBReceipt
             }
             catch (Exception e)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -303,7 +301,7 @@ namespace FenraTo.DayToDay.CBReceipt
             }
             catch (Exception e)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -321,7 +319,7 @@ namespace FenraTo.DayToDay.CBReceipt
             }
             catch (Exception e)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

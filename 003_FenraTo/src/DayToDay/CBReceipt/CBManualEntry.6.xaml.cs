@@ -30,16 +30,12 @@ using TalteTra;
 #region AppSpecificNameSpaces
 
 using AppControls;
-using LDAddon.ServiceInterface.DayToDay;
-using LDMain.DayToDayService;
 
 using Model;
-using Model.DayToDayModel;
 
 #region webref
 
 using FenraTo.DayToDayProxy;
-using LDMain.UserValidationProxy;
 
 #endregion webref
 

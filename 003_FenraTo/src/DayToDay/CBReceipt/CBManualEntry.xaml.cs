@@ -7,17 +7,11 @@ using System.Windows.Documents;
 using System.Windows.Input;
 using System.Windows.Media.Animation;
 
-using LD.DataAccessLib;
-using LD.Businesslogic;
-using LD.Dataobjects;
 using System.Collections.ObjectModel;
 using DevExpress.Xpf.Charts;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors;
 using DevExpress.Utils;
-using AldeRia.DevX.ExtendedGridColumns;
-using AldeRia.DevX.ExtendedGridColumns.Helpers;
-using AldeRia.DevX;
 using DevExpress.Xpf.PdfViewer;
 using System.Windows.Threading;
 using FenraTo.AddonProxy;

@@ -5,7 +5,6 @@ using System.Windows.Input;
 using Microsoft.Windows.Controls;
 using DevExpress.Xpf.Grid;
 using System.Windows.Data;
-using Confirmation;
 using System.Collections.ObjectModel;
 using System.IO;
 using System.Collections.Generic;
@@ -23,7 +22,6 @@ using DevExpress.Xpf.Grid.ServerMode;
 using System.ServiceModel;
 using System.Globalization;
 using Model;
-using LDAddon;
 
 namespace FenraTo.DayToDay.DailyPurchaseSale
 {

@@ -12,14 +12,10 @@ using DevExpress.Xpf.Grid;
 using FenraTo.DayToDayProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.LDErrorWriter;
-using FenraTo.DayToDay.LeaserFunc.FrmLoadClosingLeaserUds;
-using FenraTo.DayToDay.LeaserFunc.FrmLoadClosingLeaserLd;
 using Model;
 using AppControls;
 using System.Windows.Controls;
-using LDAddOn;
 using System.Data;
-using LDAddon.bll;
 using System.Windows.Threading;
 using FenraTo.DayToDay.DematShInOutward;
 

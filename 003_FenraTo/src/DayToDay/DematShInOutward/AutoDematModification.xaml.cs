@@ -10,7 +10,6 @@ using DevExpress.Xpf.Editors;
 using System.Linq;
 using System.Globalization;
 using FenraTo.LDErrorWriter;
-using ServerSerialization;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Controls;
 using System.Windows.Threading;

@@ -12,20 +12,14 @@ using System.Windows.Threading;
 using System.Windows.Controls.Primitives;
 using System.Globalization;
 using System.Linq;
-using AldeRia.BLL;
 using TalteTra;
 using FenraTo;
-using FenraTo.Adhoc;
 using FenraTo.DayToDay.DematShInOutward;
 using FenraTo.UtilityServiceProxy;
 using FenraTo.DayToDayProxy;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Editors.Settings;
-using FenraTo.Adhoc.Syncfusion;
-using AldeRia.bll;
-using TalteTra.WCF_Factory;
-using FenraTo.Adhoc.GridColumnGenerator;
 
 namespace FenraTo.DayToDay.DematShInOutward
 {

@@ -10,7 +10,6 @@ using System.Windows.Input;
 using System.Windows.Media.Animation;
 using AppControls;
 using FenraTo;
-using FenraTo.BusinessRuleLayer;
 using Model;
 using System.Collections;
 using System.Collections.ObjectModel;

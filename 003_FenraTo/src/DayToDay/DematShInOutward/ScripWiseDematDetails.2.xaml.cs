@@ -3,7 +3,6 @@ using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using Model;
-using ServerSerialization;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -1,13 +1,9 @@
 #region References
 using AppControls;
-using LD.Model;
-using LDAddon.bll;
-using LDAddonWPF.Helpers.Binding;
-using LDAddonWPF.Helpers.UserInfo;
+using Model;
 using FenraTo.AddonProxy;
 using FenraTo.DayToDayProxy;
 using FenraTo.MasterProxy;
-using LDMain.Reports.SettlementWise;
 using Model;
 using System;
 using System.Collections.Generic;

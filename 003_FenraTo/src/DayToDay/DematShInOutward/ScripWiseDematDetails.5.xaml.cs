@@ -587,7 +587,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                 }
                 catch (Exception ex)
                 {
-                    LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                    LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                     return false;
                 }
             };

@@ -11,8 +11,6 @@ using DevExpress.XtraPrinting;
 using AppControls;
 using Model;
 using FenraTo.MasterProxy;
-using Helpers;
-using UID;
 using TalteTra;
 
 using LD;
@@ -26,7 +24,7 @@ using DevExpress.Xpf.Controls;
 using System.Xml.XPath;
 using DevExpress.Data.Filtering;
 using DevExpress.Mvvm.UI.Interactivity;
-using ServiceProxy;
+using FenraTo.ServiceProxy;
 using DevExpress.Xpf.Core.Commands;
 using DevExpress.Xpf.Printing.ProgressWindow;
 using DevExpress.XtraPrinting.Native.ForeignImpl;
@@ -41,10 +39,8 @@ using DevExpress.XtraReports.Design;
 using DevExpress.XtraReports.UserDesigner;
 using DevExpress.XtraReports.UserDesigner.Native;
 using DevExpress.XtraReports.Native.Data;
-using QueryBuilderExD.Utils;
 using FenraTo.LDErrorWriter;
 
-using LDAddon.InOut;
 using System.Windows.Threading;
 using DevExpress.Data;
 using DevExpress.Data.Summary;

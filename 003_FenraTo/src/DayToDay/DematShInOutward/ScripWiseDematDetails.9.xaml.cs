@@ -6,7 +6,6 @@ using System.Windows.Documents;
 using AppControls;
 using DevExpress.Xpf.Core;
 using Model;
-using LDReportModel;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.XtraPrinting;

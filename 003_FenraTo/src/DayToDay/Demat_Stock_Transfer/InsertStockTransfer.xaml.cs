@@ -4,7 +4,6 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
 {
     using AppControls;
     using FenraTo.MainReportProxy;
-    using LDServiceFactory;
     using System;
     using System.Collections.Generic;
     using System.Collections.ObjectModel;
@@ -25,7 +24,6 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
     using System.Windows.Threading;
     using DevExpress.Xpf.Editors;
     using FenraTo.LDErrorWriter;
-    using Utility;
 
     /// <summary>
     /// Interaction logic for InsertStockTransfer.xaml
@@ -534,7 +532,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                     }
                     catch (Exception ex)
                     {
-                        LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                        LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                     }
                 };
                 IsLoading = true;
@@ -577,7 +575,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             catch (Exception ex)
             {
                 this.IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -620,7 +618,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                     }
                     catch (Exception ex)
                     {
-                        LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                        LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                     }
                 },
                 Title = "Select Dp Code/ID"
@@ -860,7 +858,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 }
                 catch (Exception ex)
                 {
-                    LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                    LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                     this.IsLoading = false;
                 }
             }
@@ -903,7 +901,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -968,7 +966,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             catch (Exception ex)
             {
                 this.IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1011,7 +1009,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             {
                 this.IsLoading = false;
                 this.Dispatcher.BeginInvoke(() => this.dttrasdate.Focus());
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1041,7 +1039,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             {
                 this.IsLoading = false;
                 this.Dispatcher.BeginInvoke(() => this.dttrasdate.Focus());
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -1300,7 +1298,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         void clientGridUDS()
@@ -1340,7 +1338,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1362,7 +1360,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1378,7 +1376,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1405,7 +1403,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -1722,7 +1720,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                         }
                         catch (Exception ex)
                         {
-                            LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                            LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                         }
                     };
                     this.IsLoading = true;
@@ -1731,7 +1729,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         void validateQty(double? qty)
@@ -1856,7 +1854,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion        

@@ -11,19 +11,13 @@ using AppControls;
 using System.Data.OleDb;
 using System.Globalization;
 using FenraTo.MainReportProxy;
-using Excel;
 using System.Windows.Automation;
 using System.Security.Policy;
 using System.Windows.Media.Converters;
-using FenraTo.Helper_s;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Core;
-using SolvoRa.common.Helper;
-using ValidationPronew;
-using TalteTra.proShortCut;
 using System.Data.SqlClient;
-using FenraTo.SkyLogic;
 
 
 namespace FenraTo.DayToDay.Demat_Stock_Transfer

@@ -5,7 +5,6 @@ using AppControls;
 
 namespace FenraTo.DayToDay.Demat_Stock_Transfer
 {
-    using Core;
     using Model;
 
     public partial class NBFCtoPOA

@@ -1,7 +1,6 @@
 #region Namespaces
 
 using FenraTo.DayToDayProxy;
-using LDMain.ExceptionHandling;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;
 using FenraTo.MISReportProxy;

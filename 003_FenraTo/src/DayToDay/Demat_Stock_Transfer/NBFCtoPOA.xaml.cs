@@ -1,23 +1,13 @@
 using System.IO;
 using System.Windows;
 using System.Windows.Controls;
-using LD.PanelHelper;
-using LD.QryHelper;
-using LD.Tables;
-using LD.Tables.ADO;
-using LD.Tables.ME;
-using LDAddon1;
-using LDAddon1.Report;
 using Microsoft.Win32;
 using FenraTo.QuanevoData.DpPool_Details;
 using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
-using LD.Model.AddonModules.Model1;
-using Model = LD.Model.AddonModules.Model1;
-using LDAddon1.Report.LDGrid;
-using LD.Tables.ADO.AddonModules;
-using LD.Tables.ADO.AddonModules.Table;
+using Model;
+using Model = global::Model;
 
 namespace FenraTo.DayToDay.Demat_Stock_Transfer
 {

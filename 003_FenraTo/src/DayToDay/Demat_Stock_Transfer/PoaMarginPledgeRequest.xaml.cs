@@ -1,8 +1,5 @@
 using AppControls;
 using TalteTra;
-using LD.LDMessage;
-using LDAddon.bll;
-using SolvoRa.Report;
 using FenraTo.AddonProxy;
 using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;

@@ -9,7 +9,7 @@ using DevX = DevExpress.Xpf;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
-using Model = LD.Model;
+using Model = global::Model;
 using TalteTra;
 using DevExpress.Xpf.LayoutControl;
 using System.ServiceModel;

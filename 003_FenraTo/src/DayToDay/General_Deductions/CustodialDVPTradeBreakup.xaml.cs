@@ -8,7 +8,7 @@ using System.Windows.Ink;
 using System.Windows.Media.Animation;
 using Model;
 using FenraTo.DayToDayProxy;
-using FenraTo.EvnoNia;
+using FenraTo.LDErrorWriter;
 using AppControls;
 using System.ServiceModel;
 using FenraTo.MainReportProxy;
@@ -126,7 +126,7 @@ namespace FenraTo.DayToDay.General_Deductions
             catch (Exception ex)
             {
                 this.IsLoading = false;
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -274,7 +274,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -292,7 +292,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -337,7 +337,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

@@ -30,8 +30,6 @@ using DevExpress.XtraReports;
 using FenraTo.ReportProgressDuplexProxy;
 using System.Windows.Interactivity;
 using DevExpress.Mvvm.Native;
-using Answer = FenraTo.ReportDataProxy.Answer;
-using FenraTo.CorprateactionProxy;
 
 namespace FenraTo.DayToDay.General_Deductions {
     public partial class InstitutionalContractPrinting : BaseControl, IBaseControl {

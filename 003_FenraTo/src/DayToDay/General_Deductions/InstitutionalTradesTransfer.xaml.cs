@@ -12,7 +12,6 @@ using System.Windows.Shapes;
 using System.IO;
 using System.Linq;
 using System.Collections.ObjectModel;
-using ServerSerialization;
 using DevExpress.Xpf.Editors.Settings;
 using System.Globalization;
 using FenraTo.LDErrorWriter;

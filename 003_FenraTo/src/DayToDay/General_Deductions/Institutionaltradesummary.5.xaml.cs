@@ -14,7 +14,6 @@ using DevExpress.Xpf.Grid.LookUp;
 using System.Globalization;
 using DevExpress.Xpf.Bars;
 using System.ComponentModel;
-using FenraTo.DayToDay.Awaitedtrades;
 
 namespace FenraTo.DayToDay.General_Deductions
 {

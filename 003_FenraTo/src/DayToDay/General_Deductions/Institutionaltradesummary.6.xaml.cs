@@ -1,9 +1,7 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
-using LD.Managers.PanelManager.PanelEnums;
-using LDAddon.bll;
-using LDErrorWriter;
+using FenraTo.LDErrorWriter;
 using FenraTo.DayToDayProxy;
 using Model;
 using System;

@@ -12,12 +12,9 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.Native;
-using LDAddon.bll;
-using LDMain.Controls;
 using FenraTo.DayToDayProxy;
 using FenraTo.QueryData;
 using FenraTo.QueryDataProxy;
-using LDMain.SearchLD;
 using System.IO.IsolatedStorage;
 using TalteTra;
 using DevExpress.Xpf.Grid.LookUp;
@@ -28,7 +25,6 @@ using DevExpress.XtraRichEdit;
 using AppControls;
 using DevExpress.Xpf.Layout.Core;
 using DevExpress.Xpf.Ribbon;
-using Core.Administrator.Class;
 #endregion
 namespace FenraTo.DayToDay.General_Deductions
 {

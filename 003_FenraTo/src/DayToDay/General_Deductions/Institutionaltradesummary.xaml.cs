@@ -1,14 +1,9 @@
 using TalteTra;
-using LDMain.CommonClass;
 using FenraTo.Common;
 using FenraTo.DayToDayProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.AddonProxy;
-using LDMain.LDMessageHelper;
-using LDMain.ExcelClases;
-using LDMain.PrintClass;
-using SolvoRa.Reports;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;

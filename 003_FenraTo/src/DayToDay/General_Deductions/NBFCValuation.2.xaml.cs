@@ -14,15 +14,7 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Printing;
 using TalteTra;
-using LDAddon.bll;
-using SolvoRa.Addon_Code;
-using SolvoRa.LdMainWindow;
-using SolvoRa.Reports;
 using Model;
-using SolvoRa.Reports.PreviewWindow;
-using ServerSerialization;
-using Reports;
-using SolvoRa.Loader;
 using FenraTo.QueryDataProxy;
 using FenraTo.SystemSupportProxy;
 

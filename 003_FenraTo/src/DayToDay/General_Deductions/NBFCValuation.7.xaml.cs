@@ -1,7 +1,7 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
 using TalteTra;
-using LD.Model;
+using Model;
 using FenraTo.AddonProxy;
 using FenraTo.DayToDayProxy;
 using FenraTo.QueryDataProxy;

@@ -18,9 +18,6 @@ using Model;
 
 using FenraTo.DayToDayProxy;
 using FenraTo.DayToDay.General_Deductions;
-using LDMain.Ledger_Display;
-using LDMain.TableCode;
-using LDMain.Trade_Punching;
 
 using TalteTra;
 #endregion

@@ -4,7 +4,6 @@ using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using TalteTra;
-using LDAddon.BLL;
 using FenraTo.DayToDayProxy;
 using Microsoft.Win32;
 using Model;

@@ -9,9 +9,7 @@ namespace FenraTo.DayToDay.General_Deductions
     using System.Windows.Input;
     using System.Reflection;
     using AppControls;
-    using LDMain.DailyproductionProxy;
     using Model;
-    using LDMain.ChequesProxy;
     using TalteTra;
     using FenraTo.DayToDayProxy;
     using System.IO;

@@ -22,7 +22,6 @@ using FenraTo;
 using SolvoRa;
 using FenraTo.AddonProxy;
 using FenraTo.MainReportProxy;
-using LDMain.BrokerageDefinitionProxy;
 using TalteTra;
 using FenraTo.DayToDayProxy;
 

@@ -17,9 +17,7 @@ using DevExpress.Xpf.Grid;
 using FenraTo.AddonProxy;
 using Model;
 using FenraTo.DayToDayProxy;
-using Model.DayToDay.General_Deductions;
 using FenraTo.LDErrorWriter;
-using LDAddon.Entities;
 
 
 namespace FenraTo.DayToDay.General_Deductions

@@ -1,9 +1,7 @@
 using AppControls;
 using FenraTo.AddonProxy;
-using LDMain.CommonInformation;
 using FenraTo.DayToDayProxy;
 using FenraTo.Import;
-using LDMain.NewForms;
 using FenraTo.LDErrorWriter;
 using FenraTo.ReportDataProxy;
 using FenraTo.SystemSupportProxy;
@@ -29,7 +27,6 @@ using DevExpress.Xpf.Docking;
 using System.ServiceModel;
 using DevExpress.Xpf.Controls;
 using FenraTo.Common;
-using LDMain.SystemUtilitiesProxy;
 
 namespace FenraTo.DayToDay.HoldingTransactionCharges
 {

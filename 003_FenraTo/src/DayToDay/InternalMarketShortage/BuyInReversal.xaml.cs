@@ -6,7 +6,6 @@ using DevExpress.Xpf.Grid;
 using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;
 using Model;
-using ServerSerialization;
 using TalteTra;
 using FenraTo.SystemSupportProxy;
 using DevExpress.Xpf.Editors.Validation;

@@ -16,8 +16,6 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
 using TalteTra;
-using SolvoRa.Report;
-using FenraTo.CommonFilesCSharp;
 using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;

@@ -8,19 +8,15 @@ using System.Windows;
 using System.Windows.Input;
 
 using Microsoft.Win32;
-using LD.Base;
 using FenraTo;
 using Model;
-using Helpers;
 using DevExpress.Xpf.Grid;
 using AppControls;
 using DevExpress.Xpf.Grid.LookUp;
 using System.Data;
-using LDMain.LDCaching;
 using DevExpress.Xpf.Core.Native;
 using FenraTo.LDErrorWriter;
 using FenraTo.DayToDay;
-using inpSalesclass;
 using DevExpress.Xpf.Printing;
 using System.Drawing.Printing;
 using System.Diagnostics;
@@ -32,8 +28,7 @@ using FenraTo.AddonProxy;
 using DevExpress.Xpf.Docking;
 using System.Windows.Controls.Primitives;
 using FenraTo.MainReportProxy;
-using LD.Model;
-using MainReports;
+using FenraTo.MainReports;
 using DevExpress.Xpf.Grid.Printing;
 #endregion
 

@@ -7,8 +7,6 @@ using DevExpress.Xpf.Controls;
 using AppControls;
 using FenraTo.MISReportProxy;
 using Model;
-using Helpers;
-using ServerSerialization;
 
 namespace FenraTo.DayToDay.ShareIODemat
 {

@@ -8,12 +8,9 @@ using Model;
 using DevExpress.Xpf.Grid;
 using System.Reflection;
 using AppControls;
-using FenraTo.CommonSvr;
 using System.Globalization;
 using DevExpress.Xpf.Printing;
-using FenraTo.EvnoNia;
-using ServerSerialization;
-using AddonBLL;
+using FenraTo.LDErrorWriter;
 using FenraTo.DayToDayProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.AddonProxy;
@@ -94,7 +91,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -125,7 +122,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             catch (Exception ex)
             {
                 base.IsLoading = false;
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void CallSettlement()
@@ -361,7 +358,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             {
                 base.IsLoading = false;
                 myFlipper.StopTimer();
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
     }

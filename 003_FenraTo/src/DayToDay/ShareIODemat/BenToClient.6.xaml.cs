@@ -9,8 +9,6 @@ using System.IO;
 using System.ServiceModel.Channels;
 using System.Runtime.Serialization.Formatters.Binary;
 using FenraTo.AddonProxy;
-using FenraTo.LDLogWriter;
-using FenraTo.GarnoTo;
 using FenraTo.Common;
 using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;
@@ -27,7 +25,6 @@ using System.ServiceModel;
 using DevExpress.Xpf.Editors.Validation;
 using System.Windows.Controls.Primitives;
 using DevExpress.Xpf.Grid.Native;
-using FenraTo.BillPrint;
 using System.Windows.Media.Animation;
 using System.Dynamic;
 using DevExpress.Xpf.Printing;
@@ -37,7 +34,6 @@ using MessageBoxButton = AppControls.MsgBoxBtnType;
 using DevExpress.XtraRichEdit.Layout;
 using System.Drawing.Printing;
 using System.Diagnostics;
-using FenraTo.DayToDayAddOn;
 
 namespace FenraTo.DayToDay.ShareIODemat
 {

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Windows;
 using System.Windows.Controls;
 using AppControls;
-using LDInterface;
 using System.Windows.Threading;
 using System.ServiceModel;
 using Microsoft.Win32;
@@ -11,16 +10,13 @@ using System.Linq;
 using DevExpress.Xpf.Core;
 using FenraTo.QuanevoData;
 using DevExpress.Xpf.Grid;
-using FenraTo.ShareproClient;
 using Model;
 using FenraTo.DayToDayProxy;
 using DevExpress.Xpf.Editors;
 using FenraTo.MISReportProxy;
 using FenraTo.MainReportProxy;
-using FenraTo.mPay;
 using DevExpress.Xpf.Controls;
 using Xceed.Wpf.Toolkit;
-using FenraTo.DownloadFileEngine;
 using TalteTra;
 
 namespace FenraTo.DayToDay.ShareIODemat

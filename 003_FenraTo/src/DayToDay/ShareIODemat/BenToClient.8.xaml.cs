@@ -9,12 +9,9 @@ using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using LD.Model;
-using AldeRia.bll;
-using SolvoRa.Report;
+using Model;
 using Model;
 using FenraTo.AddonProxy;
-using FenraTo.AppCode;
 
 namespace FenraTo.DayToDay.ShareIODemat
 {   

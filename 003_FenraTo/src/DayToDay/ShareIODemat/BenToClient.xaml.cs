@@ -24,9 +24,8 @@ using FenraTo.MainReportProxy;
 using AddonProxy = FenraTo.AddonProxy;
 using DayToDayProxy = FenraTo.DayToDayProxy;
 using DxBars = DevExpress.Xpf.Bars;
-using LD.Reports.MainReports;
-using LD.Reports.MISReports;
-using AddonReports = LD.Reports.Addon;
+using FenraTo.MainReports;
+using FenraTo.MISReports;
 
 namespace FenraTo.DayToDay.ShareIODemat
 {

@@ -1,9 +1,9 @@
- using System; 
-using System.Globalization; 
-using System.Windows; 
-using System.Windows.Data; 
-using System.Windows.Media; 
-using System.Windows.Markup; 
+ using System;
+using System.Globalization;
+using System.Windows;
+using System.Windows.Data;
+using System.Windows.Media;
+using System.Windows.Markup;
 
 namespace FenraTo.DayToDay.ShareIODemat
 {

@@ -7,7 +7,6 @@ using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Editors.Validation.Native;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo.AddonProxy;
 using FenraTo.DayToDayProxy;
 using FenraTo.MainReport;

@@ -15,7 +15,6 @@ using System.Windows.Media.Animation;
 using System.Windows.Shapes;
 
 using Model;
-using LD.Model.ApplicationService;
 using DevExpress.XtraReports;
 using AppControls;
 
@@ -31,15 +30,12 @@ using FenraTo.DayToDayProxy;
 
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
-using Model.ApplicationService.ServiceContracts;
 using DevExpress.Data;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Printing.ReportHost.Native;
 using DevExpress.Mvvm.Native;
-using SolvoRa.BillPrinting;
 using DevExpress.Xpf.LayoutControl;
 using FenraTo.MISReportProxy;
-using SolvoRa.BillPrinter;
 namespace FenraTo.DayToDay.ShareIODemat
 {
     public partial class POAtoBen : BaseControl, IBaseControl, IDisposable

@@ -11,8 +11,7 @@ using FenraTo.DayToDayProxy;
 using System.Linq.Expressions;
 using System.Windows.Controls.Primitives;
 using DevExpress.Xpf.Core.Native;
-using AldeRia.bll;
-using FenraTo.EvnoNia;
+using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;
 using AppControls;
 using System.Windows.Threading;
@@ -131,7 +130,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
                     }
                 } 
             }
-            catch (Exception ex) { IsLoading = false; EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
+            catch (Exception ex) { IsLoading = false; LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
         }
         private void GridColumnGenerator(String FormName)
         {
@@ -286,7 +285,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
                 else                   
                 loWebSrv.GetXMLFileNameAsync(e.ItemInfo.Name, string.IsNullOrWhiteSpace(ctxtRateOfAmount.Text) ? "0.00" : ctxtRateOfAmount.Text, "SCRIP");
             }
-            catch (Exception ex) { IsLoading = false; EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
+            catch (Exception ex) { IsLoading = false; LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
         }
         private void loWebSrv_GetXMLFileNameCompleted(object sender, GetXMLFileNameCompletedEventArgs e)
         {
@@ -302,7 +301,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
                 else
                     MessageHelper.Show("Record cannot be Inserted", "Message", dtTransactionDate);
             }
-            catch (Exception ex) { EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
+            catch (Exception ex) { LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
         }
         private void objUploader_UploadError(object sender, UploadErrorEventArgs e)
         {
@@ -350,7 +349,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
                     } 
                 }   
             }
-            catch (Exception ex) { EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
+            catch (Exception ex) { LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
         }
         public void EnableDisable(bool Status)
         {
@@ -506,7 +505,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         private void CallSettlementDetails()
@@ -518,7 +517,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
                 loMainWebSrv.getSettlementmasterCompleted += new EventHandler<getSettlementmasterCompletedEventArgs>(loWebSrv_getSettlementmasterCompleted);
                 loMainWebSrv.getSettlementmasterAsync(9, "", "", 0, dtTransactionDate.DateTime);
             }
-            catch (Exception ex) { EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
+            catch (Exception ex) { LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
         }
         private void loWebSrv_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
         {
@@ -560,7 +559,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
                     }
                 }
             }
-            catch (Exception ex) { EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
+            catch (Exception ex) { LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
         }
         private void grvScripWise_CellValueChanged(object sender, CellValueChangedEventArgs e)
         {

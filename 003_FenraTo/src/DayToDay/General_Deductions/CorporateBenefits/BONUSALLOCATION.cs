@@ -7,11 +7,8 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Grid.TreeList;
-using AldeRia.bll;
 using FenraTo.DayToDayProxy;
-using FenraTo.EvnoNia;
-using FenraTo.MainMenu;
-using FenraTo.MainMenuProxy;
+using FenraTo.LDErrorWriter;
 using Model;
 using System;
 using System.Collections.Generic;
@@ -56,7 +53,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             {
                 // Errors are logged and swallowed so losing focus never breaks the screen; the
                 // book type list simply keeps its previous contents.
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>

@@ -11,23 +11,17 @@ using System.Reflection;
 using FenraTo.LDErrorWriter;
 using Model;
 using DevExpress.Xpf.Grid;
-using LD.Report;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid.LookUp;
 using TalteTra;
 using FenraTo.AddonProxy;
-using LD.BLL;
 using DevExpress.Xpf.NavBar;
 using DevExpress.XtraPrinting;
 using DevExpress.Utils;
-using FenraTo.DayToDay.Despatches;
-using TalteTra.ReportMetadata;
 using DevExpress.XtraReports;
 using DevExpress.XtraReports.UI;
 using System.IO;
-using LD.WCF;
 using DevExpress.XtraPrintingLinks;
-using LDMain.Wealth.ClientCatalogue;
 #endregion
 
 namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits

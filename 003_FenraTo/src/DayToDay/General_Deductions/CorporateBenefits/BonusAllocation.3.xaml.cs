@@ -9,7 +9,6 @@ using System.Windows.Threading;
 using FenraTo.LDErrorWriter;
 using System.Reflection;
 using DevExpress.Xpf.Core;
-using LDMain.Cryptography;
 using System.Diagnostics;
 using System.Globalization;
 using DevExpress.Xpf.Controls;

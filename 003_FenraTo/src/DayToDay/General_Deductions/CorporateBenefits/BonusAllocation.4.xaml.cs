@@ -10,13 +10,10 @@ using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Grid;
 
-using LDMain.ServiceHelper;
 using TalteTra;
 using DevExpress.Xpf.Core;
 using Model;
-using LD.Model.Shared;
 using FenraTo.DayToDay;
-using LDAddon.bllayer;
 
 
 

@@ -10,8 +10,6 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
     using FenraTo.LDErrorWriter;
     using Model;
     using FenraTo.DayToDayProxy;
-    using FenraTo.DayToDay.General_Deductions.CorporateBenefits.Base;
-    using FenraTo.DayToDayProxy.SecBenefit;
     using System.Globalization;
     public partial class BonusAllocation : BaseControl
     {
@@ -237,7 +235,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                 // user can try again.
                 IsLoading = false;
                 EnableDisablebuttons(false, false, false, true, false);
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -275,7 +273,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -372,7 +370,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             {
                 // The failure is logged, and the controls are re-enabled so that the upload can be
                 // retried.
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 IsLoading = false;
                 EnableDisableControl(true);
                 EnableDisablebuttons(false, true, true, true, false);

@@ -22,13 +22,11 @@ using System.Windows.Threading;
 using DevExpress.Xpf.Grid;
 using System.Windows.Forms;
 using Model;
-using LDMain.CharacterisationServiceReference;
 
 using DevExpress.Printing;
 using DevExpress.XtraReports.UI;
 using DevExpress.Xpf.Printing;
 
-using LDAddon.Printing.ClientFundconsumption;
 
 using System.Diagnostics;
 using System.Runtime.ExceptionServices;

@@ -22,14 +22,9 @@ using DevExpress.Utils;
 using DevExpress.Xpf.Core.FilteringUI;
 using System.ServiceModel;
 using FenraTo.DayToDayProxy;
-using Addons.Proxy;
-using LDMain.CoreControl;
 
 using DevExpress.Xpf.Charts;
 using DevExpress.Xpf.Grid.Printing;
-using CommonLib.Controls;
-using Designer;
-using SolvoRa.Report;
 using FenraTo.MainReportProxy;
 using System.Xml.Linq;
 

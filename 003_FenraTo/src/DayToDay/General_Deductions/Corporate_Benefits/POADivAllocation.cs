@@ -20,7 +20,6 @@ using FenraTo.DayToDayProxy;
 using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
-using AppControls.Properties;
 using DevExpress.Xpf.Editors;
 using Microsoft.Win32;
 using TalteTra;
