@@ -21,18 +21,8 @@ namespace FenraTo.DayToDay
 	/// its own grid tab, and the prepared zip is downloaded through the addon service. Fetches and
 	/// export are tied together by the FileName GUID.
 	/// </summary>
-	public class PersonalAd2404 : BaseControl, IBaseControl, IComponentConnector
+	public partial class PersonalAd2404 : BaseControl, IBaseControl
 	{
-		internal DevExpress.Xpf.LayoutControl.LayoutControl MainLayout;
-
-		internal DevExpress.Xpf.Editors.ComboBoxEdit cboOptionType;
-
-		internal ActionControl ActControl;
-
-		internal DevExpress.Xpf.Core.DXTabControl dxMyTab;
-
-		private bool _contentLoaded;
-
 		private SearchBox grdColumnGenerate = null;
 
 		private DayToDayServiceClient mClient = null;
@@ -813,44 +803,6 @@ namespace FenraTo.DayToDay
 			this.MainLayout = null;
 			base.DataContext = null;
 			base.Content = null;
-		}
-
-		/// <summary>
-		/// The _contentLoaded guard makes every call after the first do nothing.
-		/// </summary>
-		[DebuggerNonUserCode, GeneratedCode("PresentationBuildTasks", "4.0.0.0")]
-		public void InitializeComponent()
-		{
-			if (this._contentLoaded)
-			{
-				return;
-			}
-			this._contentLoaded = true;
-			Uri resourceLocator = new Uri("/FenraTo;component/daytoday/enamdatamig.xaml", UriKind.Relative);
-			System.Windows.Application.LoadComponent(this, resourceLocator);
-		}
-
-		[DebuggerNonUserCode, EditorBrowsable(EditorBrowsableState.Never), GeneratedCode("PresentationBuildTasks", "4.0.0.0")]
-		void IComponentConnector.Connect(int connectionId, object target)
-		{
-			switch (connectionId)
-			{
-			case 1:
-				this.MainLayout = (DevExpress.Xpf.LayoutControl.LayoutControl)target;
-				break;
-			case 2:
-				this.cboOptionType = (DevExpress.Xpf.Editors.ComboBoxEdit)target;
-				break;
-			case 3:
-				this.ActControl = (ActionControl)target;
-				break;
-			case 4:
-				this.dxMyTab = (DevExpress.Xpf.Core.DXTabControl)target;
-				break;
-			default:
-				this._contentLoaded = true;
-				break;
-			}
 		}
 	}
 }

@@ -19,7 +19,7 @@ using FenraTo.DayToDayProxy;
 
 namespace FenraTo.DayToDay.CBPayment
 {
-    public partial class CBPayManualEntry : BaseControl, IComponentConnector, IStyleConnector
+    public partial class CBPayManualEntry : BaseControl
     {
         /// <summary>
         /// Fills the form from a loaded voucher. vCBDetail is a "~"-separated list read by

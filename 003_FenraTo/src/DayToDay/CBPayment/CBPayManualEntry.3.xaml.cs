@@ -27,7 +27,7 @@ namespace FenraTo.DayToDay.CBPayment
     /// <summary>
     /// Interaction logic for CBPayManualEntry.xaml
     /// </summary>
-    public partial class CBPayManualEntry : BaseControl, IComponentConnector, IStyleConnector
+    public partial class CBPayManualEntry : BaseControl
     {
         #region CRUD Operation area
         private void CommandDelete()

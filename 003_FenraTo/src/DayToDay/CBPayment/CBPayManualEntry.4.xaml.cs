@@ -15,7 +15,7 @@ using DevExpress.Xpf.Grid;
 
 namespace FenraTo.DayToDay.CBPayment
 {
-  public partial class CBPayManualEntry : BaseControl, IBaseControl, System.Windows.Markup.IComponentConnector, System.Windows.Markup.IStyleConnector
+  public partial class CBPayManualEntry : BaseControl, IBaseControl
   {
     private void loWebSrv_CashBankPayDetailsCompleted(object sender, DayToDayProxy.CashBankPayDetailsCompletedEventArgs e)
     {

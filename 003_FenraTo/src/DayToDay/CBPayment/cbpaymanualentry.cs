@@ -30,6 +30,55 @@ namespace FenraTo.DayToDay.CBPayment
 {
     public partial class CBPayManualEntry : BaseControl, IBaseControl 
     {
+        // Controls the code-built InitializeComponent below creates.
+        private bool _contentLoaded;
+        private DevExpress.Xpf.LayoutControl.LayoutControl layoutItems;
+        private DevExpress.Xpf.LayoutControl.LayoutGroup lyoutTop;
+        private MyLookUp leSeries;
+        private TextEdit txtvoucher;
+        private DateEdit dtpVchrDt;
+        private ComboBoxEdit cboMode;
+        private LookupEditBranchMaster leBranchMaster;
+        private ComboBoxEdit cboExchange;
+        private DevExpress.Xpf.Grid.LookUp.LookUpEdit leCashbank;
+        private MyLookUp lePurpose;
+        private TextEdit txtDoc;
+        private ComboProductMaster cboProduct;
+        private TextEdit txtCheque;
+        private TextBlock lyItemBalance;
+        private Operations crud;
+        private TextEdit txtAmount;
+        private CheckEdit chkAutoVoucher;
+        private MyCrocine txtPrchs;
+        private MyCrocine txtSale;
+        private DevExpress.Xpf.LayoutControl.LayoutGroup lyoutGrid;
+        private DevExpress.Xpf.Grid.GridControl grAutoCashBank;
+        private DevExpress.Xpf.Grid.GridColumn colAcCode;
+        private DevExpress.Xpf.Grid.GridColumn colAcName;
+        private DevExpress.Xpf.Grid.GridColumn colDrCr;
+        private DevExpress.Xpf.Grid.GridColumn colDrAmount;
+        private DevExpress.Xpf.Grid.GridColumn colCrAmount;
+        private DevExpress.Xpf.Grid.GridColumn colBankName;
+        private DevExpress.Xpf.Grid.LookUp.LookUpEditSettings leBankName;
+        private DevExpress.Xpf.Grid.GridColumn colAcNo;
+        private DevExpress.Xpf.Grid.GridColumn colCheque;
+        private DevExpress.Xpf.Grid.GridColumn colNarration;
+        private DevExpress.Xpf.Grid.GridColumn colNarrat2;
+        private DevExpress.Xpf.Grid.GridColumn colNarrat3;
+        private DevExpress.Xpf.Grid.GridColumn colNarrat4;
+        private EvraNex grvwAutoCashBank;
+        private DevExpress.Xpf.Bars.BarButtonItem addRowItem;
+        private DevExpress.Xpf.Bars.BarButtonItem deleteRowItem;
+        private DevExpress.Xpf.LayoutControl.LayoutGroup lyoutGridBott;
+        private DevExpress.Xpf.Grid.GridControl grIndExchBal;
+        private EvraNex grvwIndExchBal;
+        private DevExpress.Xpf.Grid.GridControl grIndFirmBal;
+        private EvraNex grvwIndFirmBal;
+        private DevExpress.Xpf.LayoutControl.LayoutItem lyImage;
+        private MyExtendedImage imagebox1;
+        private DevExpress.Xpf.LayoutControl.LayoutItem lypdf;
+        private DevExpress.Xpf.PdfViewer.PdfViewerControl pdfViewer;
+
         /// <summary>
         /// Builds the whole visual tree in code. The _contentLoaded guard makes a second call a
         /// no-op, so handlers are never attached twice and controls are never recreated over live

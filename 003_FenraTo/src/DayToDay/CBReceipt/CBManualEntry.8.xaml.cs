@@ -15,6 +15,52 @@ namespace FenraTo.DayToDay.CBReceipt
     public partial class CBManualEntry : BaseControl, IBaseControl
     {
         #region LAYOUT DECLARATIONS
+        // Controls the code-built InitializeComponent below creates.
+        private LayoutControl layoutItems;
+        private LayoutGroup lyoutTop;
+        private MyLookUp leSeries;
+        private TextEdit txtvoucher;
+        private DateEdit dtpVchrDt;
+        private ComboBoxEdit cboMode;
+        private LookupEditBranchMaster leBranchMaster;
+        private ComboBoxEdit cboExchange;
+        private LookUpEdit leCashbank;
+        private MyLookUp lePurpose;
+        private TextEdit txtDoc;
+        private ComboBoxEdit cboProduct;
+        private TextEdit txtAmount;
+        private TextEdit txtUTRNo;
+        private Operations crud;
+        private CheckEdit chkAutoVoucher;
+        private MyCrocine txtNet;
+        private MyCrocine txtPrchs;
+        private MyCrocine txtSale;
+        private LayoutGroup lyoutGrid;
+        private GridControl grAutoCashBank;
+        private GridColumn colAcName;
+        private GridColumn colDrCr;
+        private LookUpEditSettings leBankName;
+        private GridColumn colAcNo;
+        private GridColumn colCheque;
+        private GridColumn colNarration;
+        private GridColumn colNarrat2;
+        private GridColumn colNarrat3;
+        private GridColumn colNarrat4;
+        private EvraNex grvwAutoCashBank;
+        private BarButtonItem addRowItem;
+        private BarButtonItem deleteRowItem;
+        private LayoutGroup lyoutGridBott;
+        private GridControl grIndExchBal;
+        private EvraNex grvwIndExchBal;
+        private GridControl grIndFirmBal;
+        private EvraNex grvwIndFirmBal;
+        private LayoutGroup lgimagepdf;
+        private LayoutItem lyImage;
+        private MyExtendedImage imagebox1;
+        private LayoutGroup lgpdf;
+        private LayoutItem lypdf;
+        private PdfViewerControl pdfViewer;
+
         /// <summary>
         /// Builds the whole screen in code; every control and grid column must exist here before
         /// any event handler can reference it.
