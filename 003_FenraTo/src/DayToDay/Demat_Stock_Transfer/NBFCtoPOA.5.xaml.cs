@@ -2,7 +2,6 @@ using AppControls;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
 using FenraTo.AddonProxy;
-using LDMain.Demat_Stock_Transfer;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -25,12 +24,10 @@ using DevExpress.Data.Filtering;
 using DevExpress.Xpf.PdfViewer;
 using DevExpress.Xpf.Docking.Base;
 using DevExpress.XtraReports.UI;
-using Smart.LDClasses;
 using System.IO;
 using DevExpress.XtraReports.Native;
 using FenraTo.DayToDayProxy;
 using FenraTo.MISReportProxy;
-using LDMain.Ben2Ben;
 using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Controls;
@@ -39,35 +36,6 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
 {
     public partial class NBFCtoPOA : BaseControl, IBaseControl
     {
-        #region Class Variable
-
-        Uploader objUploader;
-        MainReportsServiceClient loMainWebSrv2;
-        MISReportsServiceClient mclient;
-
-        private AddonServiceClient mOptionHistory;
-        private ComboBoxSource lstOpnType;
-
-        List<GetBenMaster> _Benid;
-
-        DayToDayServiceClient _proxyday;
-        bool SortingFlag = false;
-
-        private List<getSettlementMaster> _ListFilled;
-        private MainReportsServiceClient loMainWebSrv;
-        private int _TotalCount;
-        private List<getSettlementMaster> lstStlemntMstr;
-        private List<getSettlementMaster> lstStlemntMstr2;
-        private GetBenMaster selectditem;
-        private List<ExchMargPledg> loExchMargPl;
-        string FormType = string.Empty;
-        private modNBFCtoPOAparam param { get; set; }
-
-        bool tlProductwiseentry = false;
-        bool tlSaveRole = false;
-        Int32 tnTrfProduct;
-        DateTime ldTranDate;
-        #endregion
 
 
         /// <summary>

@@ -11,37 +11,23 @@ using System.Reflection;
 using FenraTo.LDErrorWriter;
 using Model;
 using DevExpress.Xpf.Grid;
-using LD.Report;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid.LookUp;
 using TalteTra;
 using FenraTo.AddonProxy;
-using LD.BLL;
 using DevExpress.Xpf.NavBar;
 using DevExpress.XtraPrinting;
 using DevExpress.Utils;
-using FenraTo.DayToDay.Despatches;
-using TalteTra.ReportMetadata;
 using DevExpress.XtraReports;
 using DevExpress.XtraReports.UI;
 using System.IO;
-using LD.WCF;
 using DevExpress.XtraPrintingLinks;
-using LDMain.Wealth.ClientCatalogue;
 #endregion
 
 namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
 {
     public partial class BonusAllocation : BaseControl, IBaseControl
     {
-        List<BonusallocationSC> _Maincllist;
-        List<ScripDataSC> _ImportScripcode;
-        List<LiquidBeesSc> _ImportLiqScrip;
-        List<BonusallocationSC> _Benidlist, _TranBooktype, _POATranBooktype;
-        string tcOption;
-        AddonServiceClient mOptionHistory;
-        bool lbScripimport;
-
         private void ImportClick()
         {
             try
