@@ -84,6 +84,50 @@ Friend Module MissingConstants
         End Get
     End Property
 
+    ' The field positions ClsMangementDashbord reads its '>'-delimited renewal request by.
+
+    Friend ReadOnly Property mangOpsId As Integer
+        Get
+            Throw Missing("mangOpsId")
+        End Get
+    End Property
+
+    Friend ReadOnly Property AppId As Integer
+        Get
+            Throw Missing("AppId")
+        End Get
+    End Property
+
+    Friend ReadOnly Property RenewalId As Integer
+        Get
+            Throw Missing("RenewalId")
+        End Get
+    End Property
+
+    Friend ReadOnly Property ApplicationId As Integer
+        Get
+            Throw Missing("ApplicationId")
+        End Get
+    End Property
+
+    Friend ReadOnly Property EnvironmentType As Integer
+        Get
+            Throw Missing("EnvironmentType")
+        End Get
+    End Property
+
+    Friend ReadOnly Property CustomerId As Integer
+        Get
+            Throw Missing("CustomerId")
+        End Get
+    End Property
+
+    Friend ReadOnly Property EnvironmentId As Integer
+        Get
+            Throw Missing("EnvironmentId")
+        End Get
+    End Property
+
 End Module
 
 ''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
