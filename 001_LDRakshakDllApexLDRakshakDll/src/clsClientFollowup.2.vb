@@ -26,9 +26,9 @@ Partial Public NotInheritable Class clsClientFollowup
         _decodedDataString = String.Join(",", DataString.Split(","c).[Select](Function(str) "'" & str & "'"))
 
         _outputDirectory = LocalOutPutDirectory
-        ' A False result returns the message table before any query runs.
+        ' A False result returns UccConitaints (no table) before any query runs.
         If Not TryImportRecords(_loginId, _password, DataString, _outputDirectory, CalledFrom, BranchCode, ComputerName) Then
-            Return ClientFollowupErrorMessage()
+            Return UccConitaints
         End If
 
         Try
@@ -65,7 +65,7 @@ Partial Public NotInheritable Class clsClientFollowup
                 ' Each entry is read around its underscores. Text before the first '_' adds the
                 ' exchange-type IN filter only when it is non-empty, and text after the last '_'
                 ' is the list of DP numbers. An entry with no '_' makes Substring throw, and the
-                ' Catch turns that into a message table.
+                ' Catch turns that into the failure result.
                 If CBool(strData(i).Substring(0, strData(i).IndexOf("_")) <> "") Then sql = sql & vbCrLf & "AND ((EXCTP_TYPE_CD IN ('" & SqlLiteral(strData(i).Substring(0, strData(i).IndexOf("_") - 1)) & "'))"
                 ' The middle of the entry is compared with the exchange type cut at 'DEL' or
                 ' 'TRD', so 'NSEDEL' and 'NSETRD' both become 'NSE'. The match must come after the
@@ -327,7 +327,7 @@ Partial Public NotInheritable Class clsClientFollowup
                 ' discards rows merged from earlier entries.
                 If strErrorMessage.Split("~"c)(1) = "Query not executed while fetching clientfollowup squareoff data(1)" AndAlso strErrorMessage.Split("~"c)(0) <> 0 Then
                     ClientFollowupSquqreOffErrorMessage = strErrorMessage.Split("~"c)(2)
-                    Return ClientFollowupErrorMessage()
+                    Return UccConitaints
                 End If
 
                 ' The first pass copies the column layout so the later Merge calls have a schema
@@ -340,10 +340,10 @@ Partial Public NotInheritable Class clsClientFollowup
                 dtFinal.Merge(dt)
             Next
         Catch ex As Exception
-            ' Any exception, including one from a malformed entry, becomes a message table, and
+            ' Any exception, including one from a malformed entry, becomes the failure result, and
             ' rows already merged are discarded.
             ClientFollowupSquqreOffErrorMessage = ex.Message
-            Return ClientFollowupErrorMessage()
+            Return UccConitaints
         End Try
 
         Return dtFinal

@@ -128,6 +128,13 @@ Friend Module MissingConstants
         End Get
     End Property
 
+    ''' <summary>The stored procedure clsClientFollowup runs.</summary>
+    Friend ReadOnly Property PropClientFollowup As String
+        Get
+            Throw Missing("PropClientFollowup")
+        End Get
+    End Property
+
 End Module
 
 ''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
