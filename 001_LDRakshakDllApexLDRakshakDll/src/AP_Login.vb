@@ -536,7 +536,7 @@ Public Class AP_Login
                 ' though the version has already been written.
                 For Each IpRow In dtIp.Rows
                     Udp = New UdpClient
-                    IpAdd = IPAddress.Parse(CStr(CallByName(IpRow, StringTable.GetString(44636), CallType.Get, StringTable.GetString(44645))))
+                    IpAdd = Net.IPAddress.Parse(CStr(CallByName(IpRow, StringTable.GetString(44636), CallType.Get, StringTable.GetString(44645))))
                     Udp.Connect(IpAdd, CInt(CallByName(IpRow, StringTable.GetString(44636), CallType.Get, StringTable.GetString(43945))))
                     Udp.Send(SendBytes, SendBytes.Length)
                 Next
@@ -678,6 +678,29 @@ Public Class AP_Login
     Private Shared Function SqlText(ByVal Value As String) As String
         If Value Is Nothing Then Return Value
         Return Value.Replace("'", "''")
+    End Function
+
+    ''' <summary>True when a SQL Server connection to the database opens with the login; otherwise False with the reason in ErrorMessage.</summary>
+    Private Function ValidateConnection(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As Boolean
+        Try
+            Using connection As New SqlClient.SqlConnection(SqlConnectionString(DataString, LoginId, Password))
+                connection.Open()
+            End Using
+            Return True
+        Catch ex As Exception
+            ErrorMessage = ex.Message
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>The login's version statements; what their number argument selects is not in the source.</summary>
+    Private Overloads Function ExecuteQuery(ByVal Query As String, ByVal Kind As Integer, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As Integer
+        Throw LogicNotInSource("AP_Login.ExecuteQuery")
+    End Function
+
+    ''' <summary>Reads the user's licence and session settings into the ByRef flags; not in the source.</summary>
+    Private Function BuildXmlReport(ByVal LoginId As String, ByVal Password As String, ByVal DataCompId As String, ByVal LoginType As String, ByVal ComputerName As String, ByVal IpAddress As String, ByVal UserPortNo As Object, ByRef ErrorMessage As String, ByRef ShowLicenseForm As Boolean, ByRef ShowAssignUserLicenseForm As Boolean, ByRef ShowBranchUserForm As Boolean, ByRef LoginSrNo As Object, ByRef UserSrNo As Object) As Boolean
+        Throw LogicNotInSource("AP_Login.BuildXmlReport")
     End Function
 
 End Class
