@@ -155,8 +155,12 @@ Partial Public MustInherit Class ApexClass
         Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
     End Function
 
+    ''' <summary>Its caller reads the message as "flag,text": "True," on success, "False,{reason}" on failure.</summary>
     Friend Shared Function GetCustomData(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
-        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+        Dim failure As String = String.Empty
+        Dim table As DataTable = ExecuteDataTable(Query, LoginId, Password, DataString, failure)
+        ErrorMessage = If(failure = String.Empty, "True,", "False," & failure)
+        Return table
     End Function
 
     Friend Shared Function UploadSpanMarginComparison(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable

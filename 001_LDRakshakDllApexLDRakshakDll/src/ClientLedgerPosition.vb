@@ -142,4 +142,33 @@ Public Class ClientLedgerPosition : Inherits ApexClass
 
     End Function
 
+    ' The ledger request is a code text: named code blocks (GetFullCode, from the hidden table),
+    ' the first result's columns, the requested values and the view columns, each in a layout of
+    ' its own. Those layouts are not in the source, so their builders throw saying so.
+
+    Private Shared Function FormDataString(ByVal DataString As String) As String
+        Throw LogicNotInSource("ClientLedgerPosition.FormDataString")
+    End Function
+
+    Private Shared Function GetBaseTableColumns(ByVal Table As DataTable) As String
+        Throw LogicNotInSource("ClientLedgerPosition.GetBaseTableColumns")
+    End Function
+
+    Private Shared Function GetNonTableValue(ByVal Value As String) As String
+        Throw LogicNotInSource("ClientLedgerPosition.GetNonTableValue")
+    End Function
+
+    Private Shared Function GetBaseViewDataTableColumns(ByVal Table As DataTable) As String
+        Throw LogicNotInSource("ClientLedgerPosition.GetBaseViewDataTableColumns")
+    End Function
+
+    ''' <summary>The value as text; "" for Nothing and DBNull.</summary>
+    Private Shared Function CheckDBNullAndReturnString(ByVal Value As Object) As String
+        Return GetDbNullData(Value)
+    End Function
+
+    Private Shared Function GetStackTrace(ByVal ex As Exception) As String
+        Return ex.StackTrace
+    End Function
+
 End Class

@@ -30,3 +30,24 @@ Friend Module SqlText
         Return Value.Replace("'", "''")
     End Function
 End Module
+
+''' <summary>Text helpers of the pure-debit job.</summary>
+Friend Module TextExtensions
+    ''' <summary>The part at Index (0-based) of the text split at Separator.</summary>
+    <Extension()>
+    Friend Function xSplit(ByVal Text As String, ByVal Separator As String, ByVal Index As Integer) As String
+        Return Text.Split(New String() {Separator}, StringSplitOptions.None)(Index)
+    End Function
+
+    ''' <summary>The text read as a Boolean ("True", "False", or a number).</summary>
+    <Extension()>
+    Friend Function ToBoolean(ByVal Text As String) As Boolean
+        Return CBool(Text)
+    End Function
+
+    ''' <summary>The exception's message for the job's error text.</summary>
+    <Extension()>
+    Friend Function xMessage(ByVal ex As Exception, ByVal Owner As ApexClass) As String
+        Return ex.Message
+    End Function
+End Module

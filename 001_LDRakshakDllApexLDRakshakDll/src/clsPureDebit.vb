@@ -79,4 +79,16 @@ Public NotInheritable Class clsPureDebit
             Return DataTable_Empty
         End Try
     End Function
+
+    ''' <summary>The message the import step left (its ErrorMessage).</summary>
+    Private Function GetStringProperty() As String
+        Return ErrorMessage
+    End Function
+
+    ''' <summary>A new empty table, returned when the job fails.</summary>
+    Private Shared ReadOnly Property DataTable_Empty As DataTable
+        Get
+            Return New DataTable
+        End Get
+    End Property
 End Class

@@ -70,6 +70,12 @@ Friend Module HiddenLookups
         Throw Missing("decrypt")
     End Function
 
+    ''' <summary>The same hidden decrypt, called on the text with its key (clsPureDebit).</summary>
+    <System.Runtime.CompilerServices.Extension()>
+    Friend Function decrypt(ByVal Text As String, ByVal Key As String) As String
+        Throw Missing("decrypt")
+    End Function
+
     Friend Function GetEnvObjects(ByVal ParamArray args As Object()) As Object
         Throw Missing("GetEnvObjects")
     End Function

@@ -135,6 +135,25 @@ Friend Module MissingConstants
         End Get
     End Property
 
+    ''' <summary>The code text with the named code block appended (ClientLedgerPosition).</summary>
+    Friend Function GetFullCode(ByVal Code As String, ByVal BlockName As String) As String
+        Throw Missing("GetFullCode")
+    End Function
+
+    ''' <summary>The date format clsPureDebit writes its day bounds in.</summary>
+    Friend ReadOnly Property DateTimeFormat As String
+        Get
+            Throw Missing("DateTimeFormat")
+        End Get
+    End Property
+
+    ''' <summary>The key clsPureDebit decrypts its data string with.</summary>
+    Friend ReadOnly Property ApplicationSpecificSymmetricKey As String
+        Get
+            Throw Missing("ApplicationSpecificSymmetricKey")
+        End Get
+    End Property
+
 End Module
 
 ''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
