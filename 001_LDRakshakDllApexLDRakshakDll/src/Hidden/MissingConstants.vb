@@ -259,3 +259,85 @@ Friend NotInheritable Class clsModule
         End Get
     End Property
 End Class
+
+''' <summary>The tags, texts and response builder of RkDataConnect's XML connection framework; not part of the source.</summary>
+Friend NotInheritable Class RKConstants
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property RKGetFieldDataExceptionConnectionXML As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RKGetFieldDataExceptionConnectionXML")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RKConnectionDBProviderTag As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RKConnectionDBProviderTag")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RkConnection2Text As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RkConnection2Text")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RkSPExists As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RkSPExists")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RKConnectionDBExecuteTag As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RKConnectionDBExecuteTag")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RkConnectionSQLText As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RkConnectionSQLText")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RkSpXml As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RkSpXml")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RkConnectionReturnValue As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RkConnectionReturnValue")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RkSPRecordCount As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RkSPRecordCount")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RKPass As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RKPass")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RKFail As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RKFail")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property RKConnectionKeepConnectTag As String
+        Get
+            Throw Support.HiddenTable.NotInSource("RKConstants.RKConnectionKeepConnectTag")
+        End Get
+    End Property
+
+    Friend Shared Function RKCreateTransactionResponse(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("RKConstants.RKCreateTransactionResponse")
+    End Function
+End Class
