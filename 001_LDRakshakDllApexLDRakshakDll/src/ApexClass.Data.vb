@@ -230,6 +230,28 @@ Partial Public MustInherit Class ApexClass
         Return Owner.ErrorMessage
     End Function
 
+    ''' <summary>The folder path ending in one directory separator.</summary>
+    Friend Shared Function AddDirectorySeperator(ByVal Folder As String) As String
+        If Folder.EndsWith(IO.Path.DirectorySeparatorChar) Then Return Folder
+        Return Folder & IO.Path.DirectorySeparatorChar
+    End Function
+
+    ''' <summary>The working folder of an application type; the folders are not in the source.</summary>
+    Friend Shared Function ApplicationWorkingFolder(ByVal ApplicationType As Object) As String
+        Throw LogicNotInSource("ApexClass.ApplicationWorkingFolder")
+    End Function
+
+    ''' <summary>The login type of a user; where it is read from is not in the source.</summary>
+    Friend Shared Function GetSystemInformation(ByVal LoginId As String, ByVal StaffNumber As Integer, ByVal ThirdPartyId As Integer) As Apex.ApexEnumerations.EnumLoginType
+        Throw LogicNotInSource("ApexClass.GetSystemInformation")
+    End Function
+
+    ''' <summary>The source line of the frame that threw (0 without symbols).</summary>
+    Friend Shared Function GetFileLineNumber(ByVal ex As Exception) As Integer
+        Dim trace As New StackTrace(ex, True)
+        Return trace.GetFrame(trace.FrameCount - 1).GetFileLineNumber()
+    End Function
+
     ''' <summary>The SQL Server connection string for a data string (the server name).</summary>
     Friend Shared Function GetConnectionString(ByVal DataString As String) As String
         Return "Data Source=" & DataString

@@ -99,4 +99,11 @@ Public Class ClsClientPureRiskNonTrade
         End Try
     End Sub
 
+    ''' <summary>The job's application type, which picks its working folder; not in the source.</summary>
+    Private ReadOnly Property ApplicationType As Object
+        Get
+            Throw LogicNotInSource("ClsClientPureRiskNonTrade.ApplicationType")
+        End Get
+    End Property
+
 End Class

@@ -154,6 +154,13 @@ Friend Module MissingConstants
         End Get
     End Property
 
+    ''' <summary>The balance table ClsClientPureRiskNonTrade queries (its TableName).</summary>
+    Friend ReadOnly Property ClientBalanceDataNSETOD_ As DataTable
+        Get
+            Throw Missing("ClientBalanceDataNSETOD_")
+        End Get
+    End Property
+
 End Module
 
 ''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
@@ -341,3 +348,90 @@ Friend NotInheritable Class RKConstants
         Throw Support.HiddenTable.NotInSource("RKConstants.RKCreateTransactionResponse")
     End Function
 End Class
+
+''' <summary>The status texts of the short-sales job; not part of the source.</summary>
+Friend NotInheritable Class ApexConstants
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property [DataExists] As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ApexConstants.DataExists")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property [Exception] As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ApexConstants.Exception")
+        End Get
+    End Property
+End Class
+
+''' <summary>The table names of the short-sales job; not part of the source.</summary>
+Friend NotInheritable Class PhysicalTables
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property [CompanyAsInOfDate] As String
+        Get
+            Throw Support.HiddenTable.NotInSource("PhysicalTables.CompanyAsInOfDate")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property [IndexAsOnDate] As String
+        Get
+            Throw Support.HiddenTable.NotInSource("PhysicalTables.IndexAsOnDate")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property [SectorIndexMapping] As String
+        Get
+            Throw Support.HiddenTable.NotInSource("PhysicalTables.SectorIndexMapping")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property [UpperCircuitDowerCircuitStatistics] As String
+        Get
+            Throw Support.HiddenTable.NotInSource("PhysicalTables.UpperCircuitDowerCircuitStatistics")
+        End Get
+    End Property
+End Class
+
+''' <summary>The message resources of ClsClientPureRiskNonTrade; not part of the source.</summary>
+Friend NotInheritable Class ResourceClassFinacle
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property DatabaseConnectionFailedMessages As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ResourceClassFinacle.DatabaseConnectionFailedMessages")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property _ClientPureRiskNonTrade_ As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ResourceClassFinacle._ClientPureRiskNonTrade_")
+        End Get
+    End Property
+
+    Friend Shared Function FileSaveFailedMessage(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ResourceClassFinacle.FileSaveFailedMessage")
+    End Function
+
+    Friend Shared Function DatabaseSuccessMessage_DataFetched() As String
+        Throw Support.HiddenTable.NotInSource("ResourceClassFinacle.DatabaseSuccessMessage_DataFetched")
+    End Function
+
+    Friend Shared Function FuntionFailedMessages(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ResourceClassFinacle.FuntionFailedMessages")
+    End Function
+
+    Friend Shared Function DatabaseErrorMessages(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ResourceClassFinacle.DatabaseErrorMessages")
+    End Function
+End Class
+
+''' <summary>The message ids ResourceClassFinacle is asked for.</summary>
+Friend Enum Messages
+    Fetch_Query_Failed_
+End Enum
