@@ -70,15 +70,15 @@ Partial Public Class ClsScripClientCircuitInformation
                 ElseIf CurrString = ClientName_Suffix Then
 
                 ElseIf CurrString = ClientWiseSpanNSEC_Suffix Then
-                    ClientWiseSpanDataTable.Columns.Add(ClientWiseSpanNSEC)
+                    ClientWiseSpanDataTable.Merge(ClientWiseSpanNSEC)
                 ElseIf CurrString = ClientWiseSpanNSEF_Suffix Then
-                    ClientWiseSpanDataTable.Columns.Add(ClientWiseSpanNSEF)
+                    ClientWiseSpanDataTable.Merge(ClientWiseSpanNSEF)
                 ElseIf CurrString = ClientWiseSpanCALTATRA_Suffix Then
-                    ClientWiseSpanDataTable.Columns.Add(ClientWiseSpanCALTATRA)
+                    ClientWiseSpanDataTable.Merge(ClientWiseSpanCALTATRA)
                 ElseIf CurrString = ClientWiseSpanNCDX_Suffix Then
-                    ClientWiseSpanDataTable.Columns.Add(ClientWiseSpanNCDX)
+                    ClientWiseSpanDataTable.Merge(ClientWiseSpanNCDX)
                 ElseIf CurrString = ClientWiseSpanMCXC_Suffix Then
-                    ClientWiseSpanDataTable.Columns.Add(ClientWiseSpanMCXC)
+                    ClientWiseSpanDataTable.Merge(ClientWiseSpanMCXC)
                 End If
             Next
 

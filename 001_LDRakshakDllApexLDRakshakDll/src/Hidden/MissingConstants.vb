@@ -161,6 +161,68 @@ Friend Module MissingConstants
         End Get
     End Property
 
+    ' The column suffixes and the success code of ClsScripClientCircuitInformation.
+
+    Friend ReadOnly Property ClientId_Suffix As String
+        Get
+            Throw Missing("ClientId_Suffix")
+        End Get
+    End Property
+
+    Friend ReadOnly Property ClientCode_Suffix As String
+        Get
+            Throw Missing("ClientCode_Suffix")
+        End Get
+    End Property
+
+    Friend ReadOnly Property ClientName_Suffix As String
+        Get
+            Throw Missing("ClientName_Suffix")
+        End Get
+    End Property
+
+    Friend ReadOnly Property Investor_MtoM_Suffix As String
+        Get
+            Throw Missing("Investor_MtoM_Suffix")
+        End Get
+    End Property
+
+    Friend ReadOnly Property ClientWiseSpanNSEC_Suffix As String
+        Get
+            Throw Missing("ClientWiseSpanNSEC_Suffix")
+        End Get
+    End Property
+
+    Friend ReadOnly Property ClientWiseSpanNSEF_Suffix As String
+        Get
+            Throw Missing("ClientWiseSpanNSEF_Suffix")
+        End Get
+    End Property
+
+    Friend ReadOnly Property ClientWiseSpanCALTATRA_Suffix As String
+        Get
+            Throw Missing("ClientWiseSpanCALTATRA_Suffix")
+        End Get
+    End Property
+
+    Friend ReadOnly Property ClientWiseSpanNCDX_Suffix As String
+        Get
+            Throw Missing("ClientWiseSpanNCDX_Suffix")
+        End Get
+    End Property
+
+    Friend ReadOnly Property ClientWiseSpanMCXC_Suffix As String
+        Get
+            Throw Missing("ClientWiseSpanMCXC_Suffix")
+        End Get
+    End Property
+
+    Friend ReadOnly Property SOK As String
+        Get
+            Throw Missing("SOK")
+        End Get
+    End Property
+
 End Module
 
 ''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
