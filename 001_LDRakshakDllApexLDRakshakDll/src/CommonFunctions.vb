@@ -35,3 +35,23 @@ Friend NotInheritable Class CommonFunctions
         Throw ApexClass.LogicNotInSource("CommonFunctions.writeErrorLog")
     End Sub
 End Class
+
+''' <summary>Date text for the terminal summary's SQL; its layout is not in the source.</summary>
+Friend NotInheritable Class clsUtility
+    Private Sub New()
+    End Sub
+
+    Friend Shared Function Date2StringFormat(ByVal Value As Date) As String
+        Throw ApexClass.LogicNotInSource("clsUtility.Date2StringFormat")
+    End Function
+End Class
+
+''' <summary>The per-computer connection settings of the terminal summary; not in the source.</summary>
+Friend NotInheritable Class Connection2Realm
+    Private Sub New()
+    End Sub
+
+    Friend Shared Function Connection(ByVal ComputerName As String) As Object
+        Throw ApexClass.LogicNotInSource("Connection2Realm.Connection")
+    End Function
+End Class

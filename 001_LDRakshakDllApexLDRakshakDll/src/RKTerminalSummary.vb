@@ -238,4 +238,12 @@ Public NotInheritable Class RKTerminalSummary
 
         Return dtResult
     End Function
+    ''' <summary>A double quote, around the DateDiff interval name.</summary>
+    Private Const dq As String = Chr(34)
+
+    ''' <summary>The message the import step left (its ErrorMessage).</summary>
+    Private Function LoadData() As String
+        Return ErrorMessage
+    End Function
+
 End Class

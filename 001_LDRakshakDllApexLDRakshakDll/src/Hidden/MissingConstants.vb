@@ -223,6 +223,20 @@ Friend Module MissingConstants
         End Get
     End Property
 
+    ''' <summary>The success text RKTerminalSummary looks for.</summary>
+    Friend ReadOnly Property UserSuccess As String
+        Get
+            Throw Missing("UserSuccess")
+        End Get
+    End Property
+
+    ''' <summary>The NNF client-code prefix RKTerminalSummary filters on.</summary>
+    Friend ReadOnly Property c_NNFClientCode As String
+        Get
+            Throw Missing("c_NNFClientCode")
+        End Get
+    End Property
+
 End Module
 
 ''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
