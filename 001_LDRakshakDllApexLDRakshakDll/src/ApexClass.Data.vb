@@ -252,6 +252,17 @@ Partial Public MustInherit Class ApexClass
         Return trace.GetFrame(trace.FrameCount - 1).GetFileLineNumber()
     End Function
 
+    ''' <summary>
+    ''' clsModifiedTrade's query. Its caller reads a non-empty message as failure and the text from
+    ''' its second character on as the reason, so a failure is "-" and the reason (the library's
+    ''' failure mark, as in ClsBranchWiseSummaryZoom's output name); success is "".
+    ''' </summary>
+    Friend Shared Function ModifiedTradeData(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Dim table As DataTable = ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+        If ErrorMessage <> String.Empty Then ErrorMessage = "-" & ErrorMessage
+        Return table
+    End Function
+
     ''' <summary>The SQL Server connection string for a data string (the server name).</summary>
     Friend Shared Function GetConnectionString(ByVal DataString As String) As String
         Return "Data Source=" & DataString

@@ -237,6 +237,13 @@ Friend Module MissingConstants
         End Get
     End Property
 
+    ''' <summary>The message clsModifiedTrade gives when the login check fails.</summary>
+    Friend ReadOnly Property DBConMsg As String
+        Get
+            Throw Missing("DBConMsg")
+        End Get
+    End Property
+
 End Module
 
 ''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
@@ -511,3 +518,225 @@ End Class
 Friend Enum Messages
     Fetch_Query_Failed_
 End Enum
+
+''' <summary>The request fields of clsModifiedTrade; not part of the source.</summary>
+Friend NotInheritable Class MasterBseModifiedTradeColunm
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property Action_Flag_H As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Action_Flag_H")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Auth_Status_H As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Auth_Status_H")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Tran_Id_H As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Tran_Id_H")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Tran_Id_Type_H As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Tran_Id_Type_H")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property IDTAG As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.IDTAG")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property IDREF As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.IDREF")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Id_Ref_Type As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Id_Ref_Type")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Dp_Id As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Dp_Id")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Dpc_Id As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Dpc_Id")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Client_Id As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Client_Id")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Nse_Mem_Id As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Nse_Mem_Id")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Clientbo_Id As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Clientbo_Id")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Secb_Id As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Secb_Id")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Ref_Id As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Ref_Id")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Dis_Qty As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Dis_Qty")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Con_Fir_Ref1 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Con_Fir_Ref1")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Scheme_Id As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Scheme_Id")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Pmt_Mode As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Pmt_Mode")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Pmt_Bankcode As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Pmt_Bankcode")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Pmt_Drawnon As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Pmt_Drawnon")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Pmt_Date As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Pmt_Date")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Pmt_Refno As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Pmt_Refno")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Tran_Id_D As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Tran_Id_D")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Cm_Id_Branch As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Cm_Id_Branch")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Sys_Id As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Sys_Id")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Prg_Dt As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Prg_Dt")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Prg_Id As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Prg_Id")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Oth_1 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Oth_1")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Oth_2 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Oth_2")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Oth_3 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Oth_3")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Oth_4 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Oth_4")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Oth_5 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Oth_5")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Oth_6 As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Oth_6")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property Filler As String
+        Get
+            Throw Support.HiddenTable.NotInSource("MasterBseModifiedTradeColunm.Filler")
+        End Get
+    End Property
+End Class
+
+''' <summary>The date format clsModifiedTrade writes the trade date in; not part of the source.</summary>
+Friend NotInheritable Class Util
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property GetDateFormatString As String
+        Get
+            Throw Support.HiddenTable.NotInSource("Util.GetDateFormatString")
+        End Get
+    End Property
+End Class
