@@ -143,9 +143,24 @@ Partial Public MustInherit Class ApexClass
         Return table
     End Function
 
+    ''' <summary>
+    ''' TransactionObligation's query is Oracle SQL: it runs over AP_Oracle's connection, and
+    ''' success is "Success", the text its caller checks for.
+    ''' </summary>
     Friend Shared Function ExecuteQueryObligation(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
-        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+        Dim table As DataTable = CompanyDBCON(Query, LoginId, Password, DataString, ErrorMessage)
+        If ErrorMessage = String.Empty Then ErrorMessage = "Success"
+        Return table
     End Function
+
+    ''' <summary>The exception's message, for a job's error text.</summary>
+    Friend Shared Function BuildExceptionMessage(ByVal ex As Exception) As String
+        Return ex.Message
+    End Function
+
+    ''' <summary>The obligation query opens and closes its own connection, so nothing stays open to close here.</summary>
+    Friend Shared Sub DisconnectToReportingDb(ByVal Owner As ApexClass)
+    End Sub
 
     Friend Shared Function ExecuteSQL(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
         Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)

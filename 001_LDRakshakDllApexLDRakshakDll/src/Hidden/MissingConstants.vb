@@ -244,6 +244,13 @@ Friend Module MissingConstants
         End Get
     End Property
 
+    ''' <summary>The text TransactionObligation puts before an exception's message.</summary>
+    Friend ReadOnly Property ERR_MSG_APPL_ERROR As String
+        Get
+            Throw Missing("ERR_MSG_APPL_ERROR")
+        End Get
+    End Property
+
 End Module
 
 ''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
@@ -737,6 +744,104 @@ Friend NotInheritable Class Util
     Friend Shared ReadOnly Property GetDateFormatString As String
         Get
             Throw Support.HiddenTable.NotInSource("Util.GetDateFormatString")
+        End Get
+    End Property
+End Class
+
+''' <summary>The SQL templates, codes and formats of TransactionObligation; not part of the source.</summary>
+Friend NotInheritable Class ReportingCommon
+    Private Sub New()
+    End Sub
+
+    Friend Shared Function SqlTableNull(ByVal ParamArray args As Object()) As DataTable
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.SqlTableNull")
+    End Function
+
+    Friend Shared Function BOND_OPTION_CATEGORY_TEMPLATE(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.BOND_OPTION_CATEGORY_TEMPLATE")
+    End Function
+
+    Friend Shared Function BSE_EXCHANGE_CODE(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.BSE_EXCHANGE_CODE")
+    End Function
+
+    Friend Shared Function GetTransactionUnderlyingPriceQueryString(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.GetTransactionUnderlyingPriceQueryString")
+    End Function
+
+    Friend Shared Function BOND_TRADED_TEMPLATE(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.BOND_TRADED_TEMPLATE")
+    End Function
+
+    Friend Shared Function FUTURE_TRADED_TEMPLATE(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.FUTURE_TRADED_TEMPLATE")
+    End Function
+
+    Friend Shared Function OPTION_TRADED_TEMPLATE(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.OPTION_TRADED_TEMPLATE")
+    End Function
+
+    Friend Shared Function PrepareSourceFileSql(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.PrepareSourceFileSql")
+    End Function
+
+    Friend Shared Function TRANSACTION_OBLIGATION_TYPE_O(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.TRANSACTION_OBLIGATION_TYPE_O")
+    End Function
+
+    Friend Shared Function MainCurrencyFilter(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.MainCurrencyFilter")
+    End Function
+
+    Friend Shared Function GetDateConditionToRetrieveOpenPositionsRecordsFromTransactionTable(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.GetDateConditionToRetrieveOpenPositionsRecordsFromTransactionTable")
+    End Function
+
+    Friend Shared Function GetDateConditionToRetrieveRecordsForFinalObligation(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.GetDateConditionToRetrieveRecordsForFinalObligation")
+    End Function
+
+    Friend Shared Function GetTransactionQueryStringForStrikePrice(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.GetTransactionQueryStringForStrikePrice")
+    End Function
+
+    Friend Shared Function AddUnionToTransactionQueryStringForStrikePrice(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.AddUnionToTransactionQueryStringForStrikePrice")
+    End Function
+
+    Friend Shared Function DELIVERY_MONTH_NAME_TEMPLATE(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.DELIVERY_MONTH_NAME_TEMPLATE")
+    End Function
+
+    Friend Shared Function INPUT_FILE_EXPIRY_DATE_FORMAT(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.INPUT_FILE_EXPIRY_DATE_FORMAT")
+    End Function
+
+    Friend Shared Function OPTION_CATEGORY_TEMPLATE(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.OPTION_CATEGORY_TEMPLATE")
+    End Function
+
+    Friend Shared Function TRANSACTION_OBLIGATION_TYPE_E(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.TRANSACTION_OBLIGATION_TYPE_E")
+    End Function
+
+    Friend Shared Function OPTION_EXPIRY_CATEGORY_TEMPLATE(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.OPTION_EXPIRY_CATEGORY_TEMPLATE")
+    End Function
+
+    Friend Shared Function INPUT_FILE_OBLIGATION_TYPE_CONFIGURATION(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ReportingCommon.INPUT_FILE_OBLIGATION_TYPE_CONFIGURATION")
+    End Function
+End Class
+
+''' <summary>The reporting database's connection message; not part of the source.</summary>
+Friend NotInheritable Class ReportingDbConnection
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property ConnectionErrorMsg As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ReportingDbConnection.ConnectionErrorMsg")
         End Get
     End Property
 End Class
