@@ -23,6 +23,9 @@ Public Class clsMarginShortfall
     Dim LastError2 As String = String.Empty
     Dim AnyException As String = String.Empty
     Dim LocalOutPutDirectory As String = String.Empty
+    Dim DataString As String
+    ''' <summary>The exchange segment the SPAN steps are computed for; no caller sets it.</summary>
+    Dim cmbExchangeSegment As String = String.Empty
 
     Public Function MarginShortfall(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal ShowSpan_PremiumValue As String, ByVal InclMvmNSEF As Boolean, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String) As DataTable
         Try
@@ -32,6 +35,7 @@ Public Class clsMarginShortfall
             ' four parts the index throws, and the Catch below turns that into
             ' MarginShortfallErrorMessage.
             Me.DBName = DataString.Split(CType(";", Char))(3)
+            Me.DataString = DataString
             Me.LocalOutPutDirectory = LocalOutPutDirectory
             Me.bShowSpan_PremiumValue = ShowSpan_PremiumValue
             Me.bInclMvmNSEF = InclMvmNSEF
@@ -95,6 +99,7 @@ Public Class clsMarginShortfall
             Me.LoginId = LoginId
             Me.Password = Password
             Me.DBName = DataString.Split(CType(";", Char))(3)
+            Me.DataString = DataString
             Me.LocalOutPutDirectory = LocalOutPutDirectory
             Me._TransactionDate = TransactionDate
             Me._SequenceNo = SequenceNo
@@ -224,4 +229,152 @@ Public Class clsMarginShortfall
             LastError2 = clsErrorMessages.getErrorMessage("ERR000001", New String() {ex.Message, CStr(Erl())})
         End Try
     End Sub
+
+    ''' <summary>The message the import step left (its ErrorMessage).</summary>
+    Private ReadOnly Property checkLoginsErrorMessage As String
+        Get
+            Return ErrorMessage
+        End Get
+    End Property
+
+    ' The shortfall steps below (the segment checks, the SPAN report, its query and the column
+    ' builders) are not in the source, so each throws saying so; CalculateSPAN_Risk and
+    ' CalculateSPAN_RiskPrev turn that into LastError2 or the job's message.
+
+    Private Function FindExchangeSegmentIsFNO(ByVal Segment As String) As Boolean
+        Throw LogicNotInSource("clsMarginShortfall.FindExchangeSegmentIsFNO")
+    End Function
+
+    Private Function FindExchangeSegmentIsExchMemberRegID(ByVal Segment As String) As Boolean
+        Throw LogicNotInSource("clsMarginShortfall.FindExchangeSegmentIsExchMemberRegID")
+    End Function
+
+    Private Function FindExchangeSegmentIsExchClearingMemberRegID(ByVal Segment As String) As Boolean
+        Throw LogicNotInSource("clsMarginShortfall.FindExchangeSegmentIsExchClearingMemberRegID")
+    End Function
+
+    Private Function getSpanReportComplete(ByVal ParamArray args As Object()) As String
+        Throw LogicNotInSource("clsMarginShortfall.getSpanReportComplete")
+    End Function
+
+    Private Function getSpanReportCompletePrev(ByVal ParamArray args As Object()) As String
+        Throw LogicNotInSource("clsMarginShortfall.getSpanReportCompletePrev")
+    End Function
+
+    Private Sub addDailyMTMSettlementValue(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addDailyMTMSettlementValue")
+    End Sub
+
+    Private Sub addMarkToMargin(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addMarkToMargin")
+    End Sub
+
+    Private Sub addPhysicalSettlementDeliveries(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addPhysicalSettlementDeliveries")
+    End Sub
+
+    Private Sub addPhysicalSettlementDeliveriesFuturesFinalFuturesSettlementObligation(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addPhysicalSettlementDeliveriesFuturesFinalFuturesSettlementObligation")
+    End Sub
+
+    Private Sub addSellValueFromExercisedAssigned(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addSellValueFromExercisedAssigned")
+    End Sub
+
+    Private Sub addOtherCharges(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addOtherCharges")
+    End Sub
+
+    Private Sub addSpanMarginShortFall(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addSpanMarginShortFall")
+    End Sub
+
+    Private Sub addAdditionalMarginShortfallDueToExercise(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addAdditionalMarginShortfallDueToExercise")
+    End Sub
+
+    Private Sub addInitialMargin(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addInitialMargin")
+    End Sub
+
+    Private Sub addExposureMarginRate(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addExposureMarginRate")
+    End Sub
+
+    Private Sub addMarginScripWise(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addMarginScripWise")
+    End Sub
+
+    Private Sub addInsuranceCover(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addInsuranceCover")
+    End Sub
+
+    Private Sub addCashReq(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addCashReq")
+    End Sub
+
+    Private Sub addSharesReq(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addSharesReq")
+    End Sub
+
+    Private Sub addTNCapital(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addTNCapital")
+    End Sub
+
+    Private Sub addTNSecurity(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addTNSecurity")
+    End Sub
+
+    Private Sub addTCashDeposit(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addTCashDeposit")
+    End Sub
+
+    Private Sub addScripWiseCollateralReceived(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addScripWiseCollateralReceived")
+    End Sub
+
+    Private Sub addDailyMTMSettlementAmount(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addDailyMTMSettlementAmount")
+    End Sub
+
+    Private Sub addTCashDepositNSE(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addTCashDepositNSE")
+    End Sub
+
+    Private Sub addNetAdditionalMarginDueToExercise(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addNetAdditionalMarginDueToExercise")
+    End Sub
+
+    Private Sub addNetSurplusDeficit(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addNetSurplusDeficit")
+    End Sub
+
+    Private Sub addNetSurplusDeficitComputeNet(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addNetSurplusDeficitComputeNet")
+    End Sub
+
+    Private Sub addTIENetSurplusDeficit(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addTIENetSurplusDeficit")
+    End Sub
+
+    Private Sub addNetSurplusDeficitTotal(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addNetSurplusDeficitTotal")
+    End Sub
+
+    Private Sub addDailyMTMSettlementValuePrev(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addDailyMTMSettlementValuePrev")
+    End Sub
+
+    Private Sub addMarkToMarginPrev(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addMarkToMarginPrev")
+    End Sub
+
+    Private Sub addPhysicalSettlementDeliveriesPrev(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addPhysicalSettlementDeliveriesPrev")
+    End Sub
+
+    Private Sub addPhysicalSettlementDeliveriesFuturesFinalFuturesSettlementObligationPrev(ByVal ParamArray args As Object())
+        Throw LogicNotInSource("clsMarginShortfall.addPhysicalSettlementDeliveriesFuturesFinalFuturesSettlementObligationPrev")
+    End Sub
+
 End Class

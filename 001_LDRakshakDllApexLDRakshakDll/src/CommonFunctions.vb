@@ -55,3 +55,25 @@ Friend NotInheritable Class Connection2Realm
         Throw ApexClass.LogicNotInSource("Connection2Realm.Connection")
     End Function
 End Class
+
+''' <summary>The margin-shortfall job's connection table; not in the source.</summary>
+Friend NotInheritable Class sCn
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property FreeSQLAdoConnection As DataTable
+        Get
+            Throw ApexClass.LogicNotInSource("sCn.FreeSQLAdoConnection")
+        End Get
+    End Property
+End Class
+
+''' <summary>The margin-shortfall job's SPAN report query; not in the source.</summary>
+Friend NotInheritable Class clsGeneral
+    Private Sub New()
+    End Sub
+
+    Friend Shared Function executeSqlQuery1(ByVal Query As String) As DataSet
+        Throw ApexClass.LogicNotInSource("clsGeneral.executeSqlQuery1")
+    End Function
+End Class

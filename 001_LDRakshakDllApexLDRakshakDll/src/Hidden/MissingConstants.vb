@@ -251,6 +251,13 @@ Friend Module MissingConstants
         End Get
     End Property
 
+    ''' <summary>The message clsMarginShortfall gives when there is no session.</summary>
+    Friend ReadOnly Property ExchangeCodeErrorMessage As String
+        Get
+            Throw Missing("ExchangeCodeErrorMessage")
+        End Get
+    End Property
+
 End Module
 
 ''' <summary>The circuit-limit job's result codes and error table; their values are not part of the source.</summary>
@@ -844,4 +851,14 @@ Friend NotInheritable Class ReportingDbConnection
             Throw Support.HiddenTable.NotInSource("ReportingDbConnection.ConnectionErrorMsg")
         End Get
     End Property
+End Class
+
+''' <summary>The message and column-name table of clsMarginShortfall, read by code; not part of the source.</summary>
+Friend NotInheritable Class clsErrorMessages
+    Private Sub New()
+    End Sub
+
+    Friend Shared Function getErrorMessage(ByVal Code As String, ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("clsErrorMessages.getErrorMessage")
+    End Function
 End Class
