@@ -433,4 +433,19 @@ Public NotInheritable Class clsFOBannedScrip
         Return dt
     End Function
 
+    ''' <summary>
+    ''' Wraps both column expressions and values in the SQL; what it turns each into (which it
+    ''' quotes and how) cannot be read off these uses, so it throws saying so.
+    ''' </summary>
+    Private Shared Function APD(ByVal Text As String) As String
+        Throw LogicNotInSource("clsFOBannedScrip.APD")
+    End Function
+
+    ''' <summary>Runs the ban-list query; success is "No Error", the text its caller checks for.</summary>
+    Private Shared Function E_ExchangeSpecialSymbolFetch(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Dim table As DataTable = ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+        If ErrorMessage = String.Empty Then ErrorMessage = "No Error"
+        Return table
+    End Function
+
 End Class
