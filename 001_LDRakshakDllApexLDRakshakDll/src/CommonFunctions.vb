@@ -77,3 +77,18 @@ Friend NotInheritable Class clsGeneral
         Throw ApexClass.LogicNotInSource("clsGeneral.executeSqlQuery1")
     End Function
 End Class
+
+''' <summary>The exceptions the obligation jobs caught, in the order they were caught.</summary>
+Friend Module ErrorLog
+    Friend ReadOnly ErrorCollection As New List(Of Exception)
+End Module
+
+''' <summary>The obligation jobs' error log file; what it holds and where it goes is not in the source.</summary>
+Friend NotInheritable Class Log
+    Private Sub New()
+    End Sub
+
+    Friend Shared Sub CreateErrorLogTXT()
+        Throw ApexClass.LogicNotInSource("Log.CreateErrorLogTXT")
+    End Sub
+End Class

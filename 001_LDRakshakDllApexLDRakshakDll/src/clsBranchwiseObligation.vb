@@ -23,6 +23,8 @@ Public NotInheritable Class clsBranchwiseObligation
     Private _TransactionDate As Date
     Private _TurnOverOnStrikePrice As Boolean
     Private _LocalOutPutDirectory As String
+    ''' <summary>The last query built, kept for callers other than OLD.</summary>
+    Private _QUERY As String
 #End Region
 
     ''' <summary>
@@ -1107,6 +1109,31 @@ Public NotInheritable Class clsBranchwiseObligation
             parts(i) = If(part = "", "", "[" & part.Replace("]", "]]") & "]")
         Next
         Return String.Join(".", parts)
+    End Function
+
+    ''' <summary>The text with each single quote doubled; it goes between the query's own quotes.</summary>
+    Private Shared Function _QtsRt(ByVal Value As Object) As String
+        Return CStr(Value).Replace("'", "''")
+    End Function
+
+    ' The date literals (_QtsRd, and _QtsEq with its comparison) have a layout that is not in the
+    ' source, and what KillData releases for the login is not either, so they throw saying so.
+
+    Private Shared Function _QtsRd(ByVal Value As Date) As String
+        Throw LogicNotInSource("clsBranchwiseObligation._QtsRd")
+    End Function
+
+    Private Shared Function _QtsEq(ByVal Value As Date) As String
+        Throw LogicNotInSource("clsBranchwiseObligation._QtsEq")
+    End Function
+
+    Private Shared Sub KillData(ByVal LoginId As String)
+        Throw LogicNotInSource("clsBranchwiseObligation.KillData")
+    End Sub
+
+    ''' <summary>Runs the obligation query; ErrMsg is "" on success, otherwise the reason.</summary>
+    Private Shared Function GetDT(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrMsg As String) As DataTable
+        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrMsg)
     End Function
 
 End Class

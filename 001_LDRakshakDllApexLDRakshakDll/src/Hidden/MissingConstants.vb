@@ -862,3 +862,49 @@ Friend NotInheritable Class clsErrorMessages
         Throw Support.HiddenTable.NotInSource("clsErrorMessages.getErrorMessage")
     End Function
 End Class
+
+''' <summary>The messages of clsBranchwiseObligation; not part of the source.</summary>
+Friend NotInheritable Class ErrorMsg
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property LoginFailed As String
+        Get
+            Throw Support.HiddenTable.NotInSource("ErrorMsg.LoginFailed")
+        End Get
+    End Property
+
+    Friend Shared Function UnExpectedError(ByVal Code As Integer) As String
+        Throw Support.HiddenTable.NotInSource("ErrorMsg.UnExpectedError")
+    End Function
+End Class
+
+''' <summary>The exchange names clsBranchwiseObligation filters on; not part of the source.</summary>
+Friend NotInheritable Class gExchangeName
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property BSE As String
+        Get
+            Throw Support.HiddenTable.NotInSource("gExchangeName.BSE")
+        End Get
+    End Property
+End Class
+
+''' <summary>The segment names clsBranchwiseObligation filters on; not part of the source.</summary>
+Friend NotInheritable Class gSegmentType
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property CASH As String
+        Get
+            Throw Support.HiddenTable.NotInSource("gSegmentType.CASH")
+        End Get
+    End Property
+
+    Friend Shared ReadOnly Property BC As String
+        Get
+            Throw Support.HiddenTable.NotInSource("gSegmentType.BC")
+        End Get
+    End Property
+End Class
