@@ -699,7 +699,7 @@ Public Class AP_Login
     End Function
 
     ''' <summary>Reads the user's licence and session settings into the ByRef flags; not in the source.</summary>
-    Private Function BuildXmlReport(ByVal LoginId As String, ByVal Password As String, ByVal DataCompId As String, ByVal LoginType As String, ByVal ComputerName As String, ByVal IpAddress As String, ByVal UserPortNo As Object, ByRef ErrorMessage As String, ByRef ShowLicenseForm As Boolean, ByRef ShowAssignUserLicenseForm As Boolean, ByRef ShowBranchUserForm As Boolean, ByRef LoginSrNo As Object, ByRef UserSrNo As Object) As Boolean
+    Private Function BuildXmlReport(ByVal LoginId As String, ByVal Password As String, ByVal DataCompId As String, ByVal LoginType As String, ByVal ComputerName As String, ByVal IpAddress As String, ByVal UserPortNo As Integer, ByRef ErrorMessage As String, ByRef ShowLicenseForm As Boolean, ByRef ShowAssignUserLicenseForm As Boolean, ByRef ShowBranchUserForm As Boolean, ByRef LoginSrNo As Integer, ByRef UserSrNo As String) As Boolean
         Throw LogicNotInSource("AP_Login.BuildXmlReport")
     End Function
 

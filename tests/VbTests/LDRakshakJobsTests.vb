@@ -1,0 +1,64 @@
+Imports System.IO
+Imports LDRakshakDll.Apex.LDRakshak.Dll
+Imports Xunit
+
+' Rules of the job helpers written from their callers (001, second pass). None of them reaches
+' the hidden table or a database server: the failing queries stop at their connection string.
+Public Class LDRakshakJobsTests
+
+    ' A data string with a key SqlClient does not know makes the connection string fail at once.
+    Private Const BadDataString As String = "server;Unknown Key=1"
+
+    ' The circuit-limit header line becomes the columns; the empty name after its trailing "|"
+    ' is skipped and every further line is a row.
+    <Fact>
+    Public Sub GetFileDSFromString_ReadsTheHeaderAsColumnsAndLinesAsRows()
+        Dim table = CommonFunctions.GetFileDSFromString("FileHeader|LoopID|" & vbCrLf & "H|7" & vbCrLf)
+        Assert.Equal({"FileHeader", "LoopID"}, table.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName).ToArray())
+        Assert.Equal(1, table.Rows.Count)
+        Assert.Equal("7", table.Rows(0)("LoopID"))
+    End Sub
+
+    ' The commodity dashboard fails only when a worker left a non-blank message.
+    <Fact>
+    Public Sub CallGroupingNewPosition_JoinsOnlyNonBlankMessages()
+        Assert.Equal("", clsGlobalUsingSql.CallGroupingNewPosition("CommodityMarketDashboardNew", "", "  ", Nothing))
+        Assert.Equal("a" & vbCrLf & "b", clsGlobalUsingSql.CallGroupingNewPosition("CommodityMarketDashboardNew", "a", "", "b"))
+    End Sub
+
+    ' The pure-debit job reads "flag,text": a failed query gives False and its reason.
+    <Fact>
+    Public Sub GetCustomData_ReportsAFailureAsFalseAndItsReason()
+        Dim message As String = Nothing
+        ApexClass.GetCustomData("select 1", "u", "p", BadDataString, message)
+        Assert.False(message.xSplit(",", 0).ToBoolean())
+        Assert.NotEqual("", message.xSplit(",", 1))
+    End Sub
+
+    ' The modified-trade job reads a non-empty message as failure and the text after its first
+    ' character as the reason.
+    <Fact>
+    Public Sub ModifiedTradeData_MarksAFailureWithALeadingDash()
+        Dim message As String = Nothing
+        ApexClass.ModifiedTradeData(Nothing, "select 1", "u", "p", BadDataString, message)
+        Assert.StartsWith("-", message)
+        Assert.True(message.Length > 1)
+    End Sub
+
+    ' The SMS job treats a message starting with "Erro" as a failed lookup.
+    <Fact>
+    Public Sub MiddlewareLoadData_ReportsAnUnreachableServiceAsAnError()
+        Dim message As String = Nothing
+        clsApexMiddleware.LoadData(Nothing, "<AccountIds/>", "u", "p", "http://localhost:1/", message)
+        Assert.StartsWith("Erro", message)
+    End Sub
+
+    ' The working folder gets exactly one trailing separator.
+    <Fact>
+    Public Sub AddDirectorySeperator_AddsTheSeparatorOnce()
+        Dim folder = Path.Combine("a", "b")
+        Assert.Equal(folder & Path.DirectorySeparatorChar, ApexClass.AddDirectorySeperator(folder))
+        Assert.Equal(folder & Path.DirectorySeparatorChar, ApexClass.AddDirectorySeperator(folder & Path.DirectorySeparatorChar))
+    End Sub
+
+End Class
