@@ -6,8 +6,10 @@ Partial Public MustInherit Class SpanCalculate
     ' The SPAN engine (SPAN_Calculation) starts these workers on threads and dispatches them by
     ' segment names, and the constructor loads the raw SPAN tables by table names; all of those
     ' names come from the hidden string table. What each worker computes for its segment is not
-    ' in the source either, so each of them stops with NotSupportedException saying so. They
-    ' are only reached after the hidden table has been read.
+    ' in the source either: LoadTable and ClearSegment throw NotSupportedException saying so, and the
+    ' workers, which run on threads where an exception would end the process, put that message
+    ' in SpanErrorMessage, which SPAN_Calculation's callers read. They are only reached after
+    ' the hidden table has been read.
 
     Private Shared Function SpanLogicMissing(ByVal member As String) As NotSupportedException
         Return New NotSupportedException("SpanCalculate." & member & ": the SPAN segment logic and its hidden table are not part of the source.")
@@ -22,47 +24,47 @@ Partial Public MustInherit Class SpanCalculate
     End Sub
 
     Private Sub CalculateSpans()
-        Throw SpanLogicMissing("CalculateSpans")
+        SpanErrorMessage = SpanLogicMissing("CalculateSpans").Message
     End Sub
 
     Private Sub ComputeSpanTable()
-        Throw SpanLogicMissing("ComputeSpanTable")
+        SpanErrorMessage = SpanLogicMissing("ComputeSpanTable").Message
     End Sub
 
     Private Sub BuildReportTables()
-        Throw SpanLogicMissing("BuildReportTables")
+        SpanErrorMessage = SpanLogicMissing("BuildReportTables").Message
     End Sub
 
     Private Sub CalculateSegment1(ByVal SegmentKey As Object)
-        Throw SpanLogicMissing("CalculateSegment1")
+        SpanErrorMessage = SpanLogicMissing("CalculateSegment1").Message
     End Sub
 
     Private Sub CalculateSegment2(ByVal SegmentKey As Object)
-        Throw SpanLogicMissing("CalculateSegment2")
+        SpanErrorMessage = SpanLogicMissing("CalculateSegment2").Message
     End Sub
 
     Private Sub CalculateSegment3(ByVal SegmentKey As Object)
-        Throw SpanLogicMissing("CalculateSegment3")
+        SpanErrorMessage = SpanLogicMissing("CalculateSegment3").Message
     End Sub
 
     Private Sub CalculateSegment4(ByVal SegmentKey As Object)
-        Throw SpanLogicMissing("CalculateSegment4")
+        SpanErrorMessage = SpanLogicMissing("CalculateSegment4").Message
     End Sub
 
     Private Sub CalculateSegment5(ByVal SegmentKey As Object)
-        Throw SpanLogicMissing("CalculateSegment5")
+        SpanErrorMessage = SpanLogicMissing("CalculateSegment5").Message
     End Sub
 
     Private Sub CalculateSegment6(ByVal SegmentKey As Object)
-        Throw SpanLogicMissing("CalculateSegment6")
+        SpanErrorMessage = SpanLogicMissing("CalculateSegment6").Message
     End Sub
 
     Private Sub CalculateSegment7(ByVal SegmentKey As Object)
-        Throw SpanLogicMissing("CalculateSegment7")
+        SpanErrorMessage = SpanLogicMissing("CalculateSegment7").Message
     End Sub
 
     Private Sub CalculateSegment8(ByVal SegmentKey As Object)
-        Throw SpanLogicMissing("CalculateSegment8")
+        SpanErrorMessage = SpanLogicMissing("CalculateSegment8").Message
     End Sub
 
 #End Region
