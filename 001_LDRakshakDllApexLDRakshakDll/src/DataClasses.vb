@@ -56,13 +56,3 @@ Namespace SQLDatabase
     End Class
 
 End Namespace
-
-''' <summary>The library's own values.</summary>
-Friend Module modLDRakshak
-    ''' <summary>The library's version, as its assembly carries it.</summary>
-    Friend ReadOnly Property c_LDRakshakVersion As String
-        Get
-            Return GetType(ApexClass).Assembly.GetName().Version.ToString()
-        End Get
-    End Property
-End Module

@@ -908,3 +908,12 @@ Friend NotInheritable Class gSegmentType
         End Get
     End Property
 End Class
+
+''' <summary>The library's version text that clsSquareOffLog records with a session; not part of the source.</summary>
+Friend Module modLDRakshak
+    Friend ReadOnly Property c_LDRakshakVersion As String
+        Get
+            Throw Support.HiddenTable.NotInSource("modLDRakshak.c_LDRakshakVersion")
+        End Get
+    End Property
+End Module
