@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.Serialization
 Imports LDRakshakDll.Apex.LDRakshak.Dll
 Imports Xunit
 
@@ -59,6 +61,38 @@ Public Class LDRakshakJobsTests
         Dim folder = Path.Combine("a", "b")
         Assert.Equal(folder & Path.DirectorySeparatorChar, ApexClass.AddDirectorySeperator(folder))
         Assert.Equal(folder & Path.DirectorySeparatorChar, ApexClass.AddDirectorySeperator(folder & Path.DirectorySeparatorChar))
+    End Sub
+
+    Private Shared Function PrivateShared(ByVal type As Type, ByVal name As String) As MethodInfo
+        Return type.GetMethod(name, BindingFlags.Static Or BindingFlags.NonPublic)
+    End Function
+
+    ' The follow-up job reads a square-off query's message as "code~text~reason": code 1 on
+    ' failure, the text it set before the call, and the reason.
+    <Fact>
+    Public Sub FollowupGetData_CodesAFailureWithTheCallersText()
+        Dim job = CType(FormatterServices.GetUninitializedObject(GetType(clsClientFollowup)), clsClientFollowup)
+        job.ClientFollowupSquqreOffErrorMessage = "Query not executed(1)"
+        Dim args As Object() = {"select 1", "u", "p", BadDataString, Nothing}
+        GetType(clsClientFollowup).GetMethod("GetData", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(job, args)
+        Dim parts = CStr(args(4)).Split("~"c)
+        Assert.Equal("1", parts(0))
+        Assert.Equal("Query not executed(1)", parts(1))
+        Assert.NotEqual("", parts(2))
+    End Sub
+
+    ' The obligation job's text goes between its own quotes, so single quotes are doubled.
+    <Fact>
+    Public Sub ObligationQuoting_DoublesSingleQuotes()
+        Assert.Equal("O''Neil", PrivateShared(GetType(clsBranchwiseObligation), "_QtsRt").Invoke(Nothing, {"O'Neil"}))
+    End Sub
+
+    ' The report profile's column list starts with the first name and adds the others after commas.
+    <Fact>
+    Public Sub FormColumnInsert_BuildsACommaList()
+        Dim insert = PrivateShared(GetType(RkDataConnect), "FormColumnInsert")
+        Assert.Equal("ReportQuery", insert.Invoke(Nothing, {"", "ReportQuery"}))
+        Assert.Equal("A,ReportId", insert.Invoke(Nothing, {"A", "ReportId"}))
     End Sub
 
 End Class
