@@ -1,5 +1,5 @@
 ' STAND-IN. Constants, settings and lookups the jobs read by name whose values are not part of the
-' source (no file declares them and no caller shows their text). Every member throws
+' source (no file declares them and no caller shows their text). Every property and function throws
 ' NotSupportedException: the hidden table is not part of the source. Nothing is decoded and no
 ' text stands in their place.
 
