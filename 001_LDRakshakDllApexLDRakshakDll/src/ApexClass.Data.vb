@@ -143,9 +143,24 @@ Partial Public MustInherit Class ApexClass
         Return table
     End Function
 
+    ''' <summary>
+    ''' TransactionObligation's query is Oracle SQL: it runs over AP_Oracle's connection, and
+    ''' success is "Success", the text its caller checks for.
+    ''' </summary>
     Friend Shared Function ExecuteQueryObligation(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
-        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+        Dim table As DataTable = CompanyDBCON(Query, LoginId, Password, DataString, ErrorMessage)
+        If ErrorMessage = String.Empty Then ErrorMessage = "Success"
+        Return table
     End Function
+
+    ''' <summary>The exception's message, for a job's error text.</summary>
+    Friend Shared Function BuildExceptionMessage(ByVal ex As Exception) As String
+        Return ex.Message
+    End Function
+
+    ''' <summary>The obligation query opens and closes its own connection, so nothing stays open to close here.</summary>
+    Friend Shared Sub DisconnectToReportingDb(ByVal Owner As ApexClass)
+    End Sub
 
     Friend Shared Function ExecuteSQL(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
         Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
@@ -155,8 +170,12 @@ Partial Public MustInherit Class ApexClass
         Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
     End Function
 
+    ''' <summary>Its caller reads the message as "flag,text": "True," on success, "False,{reason}" on failure.</summary>
     Friend Shared Function GetCustomData(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
-        Return ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+        Dim failure As String = String.Empty
+        Dim table As DataTable = ExecuteDataTable(Query, LoginId, Password, DataString, failure)
+        ErrorMessage = If(failure = String.Empty, "True,", "False," & failure)
+        Return table
     End Function
 
     Friend Shared Function UploadSpanMarginComparison(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
@@ -224,6 +243,39 @@ Partial Public MustInherit Class ApexClass
     ''' <summary>The message the job's import step left (its ErrorMessage).</summary>
     Friend Shared Function ApexReportsForm(ByVal Owner As ApexClass) As String
         Return Owner.ErrorMessage
+    End Function
+
+    ''' <summary>The folder path ending in one directory separator.</summary>
+    Friend Shared Function AddDirectorySeperator(ByVal Folder As String) As String
+        If Folder.EndsWith(IO.Path.DirectorySeparatorChar) Then Return Folder
+        Return Folder & IO.Path.DirectorySeparatorChar
+    End Function
+
+    ''' <summary>The working folder of an application type; the folders are not in the source.</summary>
+    Friend Shared Function ApplicationWorkingFolder(ByVal ApplicationType As Object) As String
+        Throw LogicNotInSource("ApexClass.ApplicationWorkingFolder")
+    End Function
+
+    ''' <summary>The login type of a user; where it is read from is not in the source.</summary>
+    Friend Shared Function GetSystemInformation(ByVal LoginId As String, ByVal StaffNumber As Integer, ByVal ThirdPartyId As Integer) As Apex.ApexEnumerations.EnumLoginType
+        Throw LogicNotInSource("ApexClass.GetSystemInformation")
+    End Function
+
+    ''' <summary>The source line of the frame that threw (0 without symbols).</summary>
+    Friend Shared Function GetFileLineNumber(ByVal ex As Exception) As Integer
+        Dim trace As New StackTrace(ex, True)
+        Return trace.GetFrame(trace.FrameCount - 1).GetFileLineNumber()
+    End Function
+
+    ''' <summary>
+    ''' clsModifiedTrade's query. Its caller reads a non-empty message as failure and the text from
+    ''' its second character on as the reason, so a failure is "-" and the reason (the library's
+    ''' failure mark, as in ClsBranchWiseSummaryZoom's output name); success is "".
+    ''' </summary>
+    Friend Shared Function ModifiedTradeData(ByVal Owner As ApexClass, ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
+        Dim table As DataTable = ExecuteDataTable(Query, LoginId, Password, DataString, ErrorMessage)
+        If ErrorMessage <> String.Empty Then ErrorMessage = "-" & ErrorMessage
+        Return table
     End Function
 
     ''' <summary>The SQL Server connection string for a data string (the server name).</summary>

@@ -35,3 +35,60 @@ Friend NotInheritable Class CommonFunctions
         Throw ApexClass.LogicNotInSource("CommonFunctions.writeErrorLog")
     End Sub
 End Class
+
+''' <summary>Date text for the terminal summary's SQL; its layout is not in the source.</summary>
+Friend NotInheritable Class clsUtility
+    Private Sub New()
+    End Sub
+
+    Friend Shared Function Date2StringFormat(ByVal Value As Date) As String
+        Throw ApexClass.LogicNotInSource("clsUtility.Date2StringFormat")
+    End Function
+End Class
+
+''' <summary>The per-computer connection settings of the terminal summary; not in the source.</summary>
+Friend NotInheritable Class Connection2Realm
+    Private Sub New()
+    End Sub
+
+    Friend Shared Function Connection(ByVal ComputerName As String) As Object
+        Throw ApexClass.LogicNotInSource("Connection2Realm.Connection")
+    End Function
+End Class
+
+''' <summary>The margin-shortfall job's connection table; not in the source.</summary>
+Friend NotInheritable Class sCn
+    Private Sub New()
+    End Sub
+
+    Friend Shared ReadOnly Property FreeSQLAdoConnection As DataTable
+        Get
+            Throw ApexClass.LogicNotInSource("sCn.FreeSQLAdoConnection")
+        End Get
+    End Property
+End Class
+
+''' <summary>The margin-shortfall job's SPAN report query; not in the source.</summary>
+Friend NotInheritable Class clsGeneral
+    Private Sub New()
+    End Sub
+
+    Friend Shared Function executeSqlQuery1(ByVal Query As String) As DataSet
+        Throw ApexClass.LogicNotInSource("clsGeneral.executeSqlQuery1")
+    End Function
+End Class
+
+''' <summary>The exceptions the obligation jobs caught, in the order they were caught.</summary>
+Friend Module ErrorLog
+    Friend ReadOnly ErrorCollection As New List(Of Exception)
+End Module
+
+''' <summary>The obligation jobs' error log file; what it holds and where it goes is not in the source.</summary>
+Friend NotInheritable Class Log
+    Private Sub New()
+    End Sub
+
+    Friend Shared Sub CreateErrorLogTXT()
+        Throw ApexClass.LogicNotInSource("Log.CreateErrorLogTXT")
+    End Sub
+End Class
