@@ -75,6 +75,13 @@ Partial Public MustInherit Class ApexClass
 
         Private _initialized As Boolean
 
+        Public Enum Algorithm
+            Des
+            [RC2]
+            [Rijndael]
+            TripleDes
+        End Enum
+
         Private Sub New()
         End Sub
 
@@ -240,6 +247,10 @@ Partial Public MustInherit Class ApexClass
 
             Return Decrypt(data)
 
+        End Function
+
+        Public Function Decrypt(data As CryptoBuffer) As CryptoBuffer
+            Return Decrypt(New MemoryStream(data.Bytes))
         End Function
 
         Public Function Decrypt(inputStream As Stream, keyValue As CryptoBuffer) As CryptoBuffer

@@ -39,7 +39,7 @@ Public Class ClsCircuitLimit
       m_OutPutDirectoryPath = LocalOutPutDirectory
       m_TransactionDate = TransactionDate
 
-      If TryImportRecords(m_LoginId, m_Password, DataString, m_OutPutDirectoryPath, CalledFrom, BranchCode,
+      If Not TryImportRecords(m_LoginId, m_Password, DataString, m_OutPutDirectoryPath, CalledFrom, BranchCode,
                                 ComputerName
                                 ) Then
         CircuitLimitErrorMessage = ErrorCodes.InvalidUser
@@ -115,5 +115,15 @@ Public Class ClsCircuitLimit
     Return dtCircuitLimit
   End Function
 
+
+  ''' <summary>Sends the request table to the circuit service; the service and its reply are not in the source.</summary>
+  Private Function GetBCENResponse(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal Request As DataTable, ByVal ReportName As String, ByRef Report As String) As DataTable
+    Throw LogicNotInSource("ClsCircuitLimit.GetBCENResponse")
+  End Function
+
+  ''' <summary>The error text for a result code; its layout is not in the source.</summary>
+  Private Function GenerateErrorString(ByVal Code As String, ByVal Text As String) As String
+    Throw LogicNotInSource("ClsCircuitLimit.GenerateErrorString")
+  End Function
 
 End Class

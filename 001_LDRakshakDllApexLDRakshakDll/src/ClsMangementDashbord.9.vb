@@ -19,15 +19,15 @@ Partial Public NotInheritable Class ClsMangementDashbord
             _lastRunTime = iDtFromDate
             ReportId = iIntCumulative
             TextField04 = iStrDateDKIC
-            ' When this returns True, the step ends with the validation message and no data,
+            ' When this returns False, the step ends with the validation message and no data,
             ' and no report threads are started.
-            If (TryImportRecords(UserName, CloseMarker, iStrCircleId, TextField04, iStrFeederId, iStrSubdivId, iStrCircle)) = True Then
-                TextField24 = Me.GetValidationMessage()
+            If (TryImportRecords(UserName, CloseMarker, iStrCircleId, TextField04, iStrFeederId, iStrSubdivId, iStrCircle)) = False Then
+                TextField24 = Me.ErrorMessage
                 Return Nothing
             End If
 
             Dim HTLined As New Thread(AddressOf BuildReportTable)
-            Dim LTLined As New Thread(AddressOf ForwardBatch)
+            Dim LTLined As New Thread(AddressOf LoadReportData)
             Dim MeterID As New Thread(AddressOf ForwardSummary)
 
             HTLined.Name = "DashboardReport"

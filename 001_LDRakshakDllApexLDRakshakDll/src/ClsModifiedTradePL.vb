@@ -23,10 +23,10 @@ Public Class ClsModifiedTradePL
             Me.TransactionDate = TransactionDate
             Me.LocalOutPutDirectory = LocalOutPutDirectory
 
-            ' The raw DataString parameter goes to the pre-check, not the reversed field. A True
+            ' The raw DataString parameter goes to the pre-check, not the reversed field. A False
             ' result ends the call before any query is built or run.
-            If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
-                Me.ModifiedTradePLErrorMessage = LDRakshakErrorMessage(Me)
+            If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
+                Me.ModifiedTradePLErrorMessage = ErrorMessage
                 Return Nothing
             End If
 
@@ -97,7 +97,7 @@ Public Class ClsModifiedTradePL
 
         Catch ex As Exception
             ' Any exception, including bad input, yields Nothing with this prefixed message.
-            Me.ModifiedTradePLErrorMessage = "Error : " + OracleErrorMessage(ex)
+            Me.ModifiedTradePLErrorMessage = "Error : " + ex.Message
             Return Nothing
         End Try
     End Function

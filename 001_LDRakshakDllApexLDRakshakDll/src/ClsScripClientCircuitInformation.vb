@@ -26,7 +26,7 @@ Partial Public Class ClsScripClientCircuitInformation
         Me._DataString = DataString.Split(ChrW(253))(1)
         _LocalOutPutDirectory = LocalOutPutDirectory
         _TransactionDate = TransactionDate
-        If TryImportRecords(Me.LoginId, Me.Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+        If Not TryImportRecords(Me.LoginId, Me.Password, DataString, _LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
             ScripClientCircuitInformationErrorMessage = SpanErrorMessage
             Return Nothing
         End If
@@ -70,15 +70,15 @@ Partial Public Class ClsScripClientCircuitInformation
                 ElseIf CurrString = ClientName_Suffix Then
 
                 ElseIf CurrString = ClientWiseSpanNSEC_Suffix Then
-                    ClientWiseSpanDataTable.Columns.Add(ClientWiseSpanNSEC)
+                    ClientWiseSpanDataTable.Merge(ClientWiseSpanNSEC)
                 ElseIf CurrString = ClientWiseSpanNSEF_Suffix Then
-                    ClientWiseSpanDataTable.Columns.Add(ClientWiseSpanNSEF)
+                    ClientWiseSpanDataTable.Merge(ClientWiseSpanNSEF)
                 ElseIf CurrString = ClientWiseSpanCALTATRA_Suffix Then
-                    ClientWiseSpanDataTable.Columns.Add(ClientWiseSpanCALTATRA)
+                    ClientWiseSpanDataTable.Merge(ClientWiseSpanCALTATRA)
                 ElseIf CurrString = ClientWiseSpanNCDX_Suffix Then
-                    ClientWiseSpanDataTable.Columns.Add(ClientWiseSpanNCDX)
+                    ClientWiseSpanDataTable.Merge(ClientWiseSpanNCDX)
                 ElseIf CurrString = ClientWiseSpanMCXC_Suffix Then
-                    ClientWiseSpanDataTable.Columns.Add(ClientWiseSpanMCXC)
+                    ClientWiseSpanDataTable.Merge(ClientWiseSpanMCXC)
                 End If
             Next
 

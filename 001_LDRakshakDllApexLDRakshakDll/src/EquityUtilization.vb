@@ -32,7 +32,7 @@ Public NotInheritable Class EquityUtilization
             Me.terminalId = ClientCode
 
             If TryImportRecords(userLoginId, userPassword, DataString, LocalOutPutDirectoryPath, CalledFrom, BranchCode, ComputerName) = False Then
-                EquityUtilizationErrorMessage = ImportErrorMessage
+                EquityUtilizationErrorMessage = ErrorMessage
                 Return Nothing
             End If
 
@@ -339,5 +339,14 @@ Public NotInheritable Class EquityUtilization
         End Try
     End Sub
 #End Region
+
+    ''' <summary>
+    ''' Thread body: runs the SPAN calculation for the login|password|data|date|terminal request
+    ''' built in FetchEquityUtilization. Its failures land in SpanErrorMessage, which the waiting
+    ''' loop reads.
+    ''' </summary>
+    Private Sub GenerateSpan(ByVal ParameterString As Object)
+        SPAN_Calculation(CStr(ParameterString))
+    End Sub
 
 End Class

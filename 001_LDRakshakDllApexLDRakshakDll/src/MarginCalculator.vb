@@ -34,10 +34,10 @@ Public NotInheritable Class MarginCalculator
             ' True only for the exact, case-sensitive value "FromFolder".
             CalledFromFolder03 = CalledFrom = "FromFolder"
 
-            ' TryImportRecords returning True is treated as failure: the error text is copied and
+            ' TryImportRecords returning False is treated as failure: the error text is copied and
             ' Nothing is returned before any calculation starts.
-            If TryImportRecords(LoginId03, Password03, DataString, LocalOutPutDirectory03, CalledFrom03, BranchCode, ComputerName) = True Then
-                MarginCalculatorErrorMessage = SpanErrorMessage()
+            If TryImportRecords(LoginId03, Password03, DataString, LocalOutPutDirectory03, CalledFrom03, BranchCode, ComputerName) = False Then
+                MarginCalculatorErrorMessage = SpanErrorMessage
                 Return Nothing
             Else
                 Dim DataString03 As String = String.Empty
@@ -58,7 +58,7 @@ Public NotInheritable Class MarginCalculator
                 End While
                 QueueThread2.Abort()
                 If SpanErrorMessage = "" = False Then
-                    MarginCalculatorErrorMessage = SpanErrorMessage()
+                    MarginCalculatorErrorMessage = SpanErrorMessage
                     Return Nothing
                 End If
 
@@ -74,6 +74,19 @@ Public NotInheritable Class MarginCalculator
             Return Nothing
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' Thread body: runs the SPAN calculation for the Chr(6)-separated request built in
+    ''' GetMarginTable. Its failures land in SpanErrorMessage.
+    ''' </summary>
+    Private Sub CalculateSpan(ByVal ParameterString As Object)
+        SPAN_Calculation(CStr(ParameterString))
+    End Sub
+
+    ''' <summary>The account statement tables (MarginAmount among them); how they are built is not in the source.</summary>
+    Private Function PositionAccountStatement(ByVal First As Boolean, ByVal Second As Boolean, ByVal Third As Boolean) As DataSet
+        Throw LogicNotInSource("MarginCalculator.PositionAccountStatement")
     End Function
 
 End Class

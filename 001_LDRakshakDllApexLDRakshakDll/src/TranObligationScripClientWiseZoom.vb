@@ -34,8 +34,8 @@ Public NotInheritable Class TranObligationScripClientWiseZoom
             TranObligationScripClientWiseZoomStrikePrice = StrikePrice
             TranObligationScripClientWiseZoomExchangeCode = ExchangeCode
 
-            If TryImportRecords(TranObligationScripClientWiseZoomLoginId, TranObligationScripClientWiseZoomPassword, DataString, TranObligationScripClientWiseZoomLocalOutputDirectory, CalledFrom, BranchCode, ComputerName) = True Then
-                TranObligationScripClientWiseZoomErrorMessage = Parent.GetErrorMessage(Me)
+            If TryImportRecords(TranObligationScripClientWiseZoomLoginId, TranObligationScripClientWiseZoomPassword, DataString, TranObligationScripClientWiseZoomLocalOutputDirectory, CalledFrom, BranchCode, ComputerName) = False Then
+                TranObligationScripClientWiseZoomErrorMessage = ErrorMessage
                 Exit Function
             End If
 

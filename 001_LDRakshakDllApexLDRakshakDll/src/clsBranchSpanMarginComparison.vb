@@ -33,8 +33,8 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         Me.EntireExchange = EntireExchange
         Me.Exchange = Exchange
         Me.LocalOutPutDirectory = LocalOutPutDirectory
-        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
-            Me.BranchSpanMarginComparisonErrorMessage = Me.GetCustomMessage
+        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
+            Me.BranchSpanMarginComparisonErrorMessage = Me.ErrorMessage
             Return Nothing
         End If
 
@@ -178,8 +178,8 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         Dim ClientSpanArguments, PreviousSpanArguments As String
         Dim ReportThread, PremiumThread, PreviousSpanThread, ClientSpanThread As Thread
 
-        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = True Then
-            Me.BranchSpanMarginComparisonErrorMessage = Me.GetCustomMessage
+        If TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
+            Me.BranchSpanMarginComparisonErrorMessage = Me.ErrorMessage
             Return Nothing
         End If
 
@@ -241,7 +241,7 @@ Public NotInheritable Class clsBranchSpanMarginComparison
             Return Nothing
         End If
 
-        Me.DataSetPeriods = GetPeriods(True, False, False)
+        Me.DataSetPeriods = LoadAllSpanTables(True, False, False)
         Me.lastResult = GetBranchSpanComparisonDataTable()
         If Trim(Me.ErrorDescription) <> "" Then
             Me.BranchSpanMarginComparisonErrorMessage &= Me.ErrorDescription
@@ -370,5 +370,10 @@ Public NotInheritable Class clsBranchSpanMarginComparison
 
         Return Result
     End Function
+
+    ''' <summary>The client SPAN worker; what it queries is not in the source, so it reports that where the job reads its failures.</summary>
+    Private Sub GetClientSpanCallPutTrade(ByVal ParameterString As Object)
+        MtmForSquareOffWErrorMessage = LogicNotInSource("clsBranchSpanMarginComparison.GetClientSpanCallPutTrade").Message
+    End Sub
 
 End Class

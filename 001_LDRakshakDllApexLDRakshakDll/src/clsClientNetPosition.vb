@@ -31,10 +31,10 @@ Public NotInheritable Class clsClientNetPosition
             mDataString = DataString.Split(Chr(209))(2)
             mTransactionDate = TransactionDate
             mLocalOutPutDirectory = LocalOutPutDirectory
-            ' A True result ends the call before any query runs, returning Nothing with
-            ' ClassErrorMessage as the error text.
-            If TryImportRecords(mLoginId, mPassword, DataString, mLocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
-                ClientNetPositionErrorMessage = ClassErrorMessage
+            ' A False result ends the call before any query runs, returning Nothing with
+            ' the import's ErrorMessage as the error text.
+            If Not TryImportRecords(mLoginId, mPassword, DataString, mLocalOutPutDirectory, CalledFrom, BranchCode, ComputerName) Then
+                ClientNetPositionErrorMessage = ErrorMessage
                 Return Nothing
             End If
 
@@ -245,9 +245,9 @@ Public NotInheritable Class clsClientNetPosition
                 ClientNetPositionErrorMessage = IsReportDataAvailable.Split(Chr(209))(2)
                 Return Nothing
             End If
-            ' The success path also copies ClassErrorMessage, so callers must test the returned
+            ' The success path also copies ErrorMessage, so callers must test the returned
             ' table for Nothing rather than testing this text for emptiness.
-            ClientNetPositionErrorMessage = ClassErrorMessage
+            ClientNetPositionErrorMessage = ErrorMessage
             Return mClientNetPositionData
         Catch ex As Exception
             ' The True argument requests file and line information. Without debug symbols,

@@ -19,7 +19,7 @@ Public NotInheritable Class clsPureDebit
             cpd = LocalOutPutDirectory
             Dim sql As String = String.Empty
 
-            If TryImportRecords(LID, Password, DataString, cpd, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(LID, Password, DataString, cpd, CalledFrom, BranchCode, ComputerName) Then
                 PureDebitErrorMessage = Me.GetStringProperty
                 Return DataTable_Empty
             End If
@@ -79,4 +79,16 @@ Public NotInheritable Class clsPureDebit
             Return DataTable_Empty
         End Try
     End Function
+
+    ''' <summary>The message the import step left (its ErrorMessage).</summary>
+    Private Function GetStringProperty() As String
+        Return ErrorMessage
+    End Function
+
+    ''' <summary>A new empty table, returned when the job fails.</summary>
+    Private Shared ReadOnly Property DataTable_Empty As DataTable
+        Get
+            Return New DataTable
+        End Get
+    End Property
 End Class

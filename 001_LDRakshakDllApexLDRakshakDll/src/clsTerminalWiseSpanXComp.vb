@@ -27,7 +27,7 @@ Public NotInheritable Class clsTerminalWiseSpanXComp
 
             ' Gets the full, unsplit DataString parameter, not the single line stored above. True
             ' means validation failed.
-            Dim ValidationError As Boolean = TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName)
+            Dim ValidationError As Boolean = Not TryImportRecords(Me.LoginId, Me.Password, DataString, Me.LocalOutPutDirectory, CalledFrom, BranchCode, ComputerName)
 
             If ValidationError = True Then
                 CtcTerrminalWiseSpanCompErrorMessage = Me.ToString
@@ -183,5 +183,10 @@ Public NotInheritable Class clsTerminalWiseSpanXComp
             Exit Sub
         End Try
     End Sub
+
+    ''' <summary>The bhavcopy rates (table "Table": gName, SCRIP_CD, SERIES); their query is not in the source.</summary>
+    Private Function GetBhavcopyRate(ByVal First As Boolean, ByVal Second As Boolean, ByVal Third As Boolean) As DataSet
+        Throw LogicNotInSource("clsTerminalWiseSpanXComp.GetBhavcopyRate")
+    End Function
 
 End Class

@@ -21,7 +21,7 @@ namespace FenraTo.MasterProxy {
 					throw e;
 				} });
 		}
-    public void GetAMLProfileCodeeOprAsync(LD.Model.GetAMLProfileCode vAMLParam, string UserAction, object userState = null) {
+    public void GetAMLProfileCodeeOprAsync(Model.GetAMLProfileCode vAMLParam, string UserAction, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
 				try {
 					base.Channel.GetAMLProfileCodeeOpr(vAMLParam, UserAction);
@@ -93,7 +93,7 @@ namespace FenraTo.MasterProxy {
 					throw e;
 				} });
 		}
-    public void getClientNameAsync(LD.Model.GetCtclTerminalMaster client, object userState = null) {
+    public void getClientNameAsync(Model.GetCtclTerminalMaster client, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
 				try {
 					base.Channel.getClientName(client);
@@ -102,7 +102,7 @@ namespace FenraTo.MasterProxy {
 					throw e;
 				} });
 		}
-    public void GetCTCLTerminalOprAsync(LD.Model.GetCtclTerminalMaster vCTCLParam, string UserAction, object userState = null) {
+    public void GetCTCLTerminalOprAsync(Model.GetCtclTerminalMaster vCTCLParam, string UserAction, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
 				try {
 					base.Channel.GetCTCLTerminalOpr(vCTCLParam, UserAction);
@@ -193,157 +193,10 @@ namespace FenraTo.MasterProxy {
 					throw e;
 				} });
 		}
-    public void getRiskProfileDosFileAsync(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.getRiskProfileDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    /// <summary>
-    /// The six haircut doubles are positional. Swapping a B level with an A level compiles without
-    /// error and stores the values crosswise.
-    /// </summary>
-    public void SetRiskProfileAsync(int RiskProfileCode, double BHairCutlevel1, double BHairCutlevel2, double BHairCutlevel3, double AHairCutlevel1, double AHairCutlevel2, double AHairCutlevel3, string UserAction, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.SetRiskProfile(RiskProfileCode, BHairCutlevel1, BHairCutlevel2, BHairCutlevel3, AHairCutlevel1, AHairCutlevel2, AHairCutlevel3, UserAction);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    public void GetbllChqBookLoadAsync(System.Nullable<int> RecordNum, bool AllRecords, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.GetbllChqBookLoad(RecordNum, AllRecords);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    public void getBankNameAsync(object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.getBankName();
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    public void GetChqBookDetailsAsync(LD.Model.GetChequeBookMaster param, string UserAction, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.GetChqBookDetails(param, UserAction);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    public void getWholeChequeBookAsync(string tcOptionType, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.getWholeChequeBook(tcOptionType);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    public void getBankListTableSearchAsync(string str2, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.getBankListTableSearch(str2);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
     public void getChequeDosFileAsync(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, object userState = null) {
 			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
 				try {
 					base.Channel.getChequeDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    /// <summary>
-    /// There are no arguments, so the only visible effect is the background call itself.
-    /// </summary>
-    public void CheckSwBehaviourRoleAsync(object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.CheckSwBehaviourRole();
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    public void GetSotwareBehaviourAsync(System.Nullable<int> RecordNum, bool AllRecords, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.GetSotwareBehaviour(RecordNum, AllRecords);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    /// <summary>
-    /// The parameter list is forwarded in exactly the same order and with the same types. Adding,
-    /// removing or reordering a parameter here means changing the channel call below to match, or
-    /// values land in the wrong settings. Many int flags sit next to each other, so the compiler
-    /// will not catch a swap between two of them.
-    /// </summary>
-    public void SetSoftwareBehaviourAsync(int PanCompulsory, int ThirdPartyCheque, int CheckDuplicateReceiptCheque, int CurrencyMinimum, int DerivativesMinimum, double IncDecMarketRate, double IncDecBrokerage, double IncDecNetrate, int HtmlPassword, int TurnBrokMinimum, int UsePanAsPassword, int InstitutionRateUpdate, int DisAllowCashInstrate, int DisAllowFoInstrate, int FlashZeroBrokerage, int BseAutoCustodian, int RunTurnForInstitution, int ClientExternalInterface, int RestrictAcctAccess, int ChkMakerReceiptAtho, int ChkMakerPaymentAtho, int StateStampCharges, int GraceOnRunning, double MaxBrokAllowed, int CheckerAllowDelete, int DratLeastAvg, double ProMarkUp, int IncludeBF, int PanConfirmation, int InclGlobBrok, int FoAllowNegative, int GenerateClientCode, string FinanceDrColorIndicator, string FinanceCrColorIndicator, int PanCategoryWise, int PrintReceiptVoucher, int PrintPaymentVoucher, int PrintJournalVoucher, int ChkMakerJournalAtho, int ExchangeLogoOptional, int GenerateFamilyCode, string HostName, string LoginUser, string LoginPassword, int PortNumber, int SplitSpanMVM, int IgnorePostingOfCharges, int IgnoreFirmName, int KycNumberOfDays, int CCMCheckerMaker, int DaysBeforeValidity, int RunSepForMut, string SMTPServer, string SMTPLoginName, string SMTPLoginPassword, int SMTPPortNumber, double UnrealizedCredit, int ContractAutoSequenceNumber, int UseInLDFTPTransfer, double GlobalBenToPoolChg, double OFFMarketChg, double IntSettleChg, string PANVerifAddr, int GlobalProductCharge, int Jvsegment, int nAllowOtherIncomeinmis, string HostName1, string LoginUser1, string LoginPassword1, int PortNumber1, int nTplus2ageing, double nTdspercentage, System.DateTime dClientValidCutoffdate, int nCclposting, int nSPLCLICustodian, string Cqrcodeprovider, int nMultiDPOTP, int NMFSTTDISPLAY, int NGLOBALSUBPOSTING, int NRUNLOTFORINSTITUTION, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					// This is a positional call with the same argument order as the signature
-					// above. Passwords and SMTP credentials go straight to the service as given.
-					base.Channel.SetSoftwareBehaviour(PanCompulsory, ThirdPartyCheque, CheckDuplicateReceiptCheque, CurrencyMinimum, DerivativesMinimum, IncDecMarketRate, IncDecBrokerage, IncDecNetrate, HtmlPassword, TurnBrokMinimum, UsePanAsPassword, InstitutionRateUpdate, DisAllowCashInstrate, DisAllowFoInstrate, FlashZeroBrokerage, BseAutoCustodian, RunTurnForInstitution, ClientExternalInterface, RestrictAcctAccess, ChkMakerReceiptAtho, ChkMakerPaymentAtho, StateStampCharges, GraceOnRunning, MaxBrokAllowed, CheckerAllowDelete, DratLeastAvg, ProMarkUp, IncludeBF, PanConfirmation, InclGlobBrok, FoAllowNegative, GenerateClientCode, FinanceDrColorIndicator, FinanceCrColorIndicator, PanCategoryWise, PrintReceiptVoucher, PrintPaymentVoucher, PrintJournalVoucher, ChkMakerJournalAtho, ExchangeLogoOptional, GenerateFamilyCode, HostName, LoginUser, LoginPassword, PortNumber, SplitSpanMVM, IgnorePostingOfCharges, IgnoreFirmName, KycNumberOfDays, CCMCheckerMaker, DaysBeforeValidity, RunSepForMut, SMTPServer, SMTPLoginName, SMTPLoginPassword, SMTPPortNumber, UnrealizedCredit, ContractAutoSequenceNumber, UseInLDFTPTransfer, GlobalBenToPoolChg, OFFMarketChg, IntSettleChg, PANVerifAddr, GlobalProductCharge, Jvsegment, nAllowOtherIncomeinmis, HostName1, LoginUser1, LoginPassword1, PortNumber1, nTplus2ageing, nTdspercentage, dClientValidCutoffdate, nCclposting, nSPLCLICustodian, Cqrcodeprovider, nMultiDPOTP, NMFSTTDISPLAY, NGLOBALSUBPOSTING, NRUNLOTFORINSTITUTION);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    public void getExchangeSecurityCodeAsync(object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.getExchangeSecurityCode();
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    /// <summary>
-    /// Like SetSoftwareBehaviourAsync, this forwards a long positional list. Adjacent strings and
-    /// the numerator/denominator doubles swap silently if their order drifts from the channel call.
-    /// </summary>
-    public void SetDerivativeMarketOprAsync(string icinternalcode, string icscripname, string icscripcode, string icdemat, string icinstrutype, int inmultiplier, System.DateTime idexpirydate, int infoperiod, string iccashsearchcode, int inbaseunit, string icunitofmeasurement, string icunitoftrading, long intradeablelot, double inpricenumerator, double inpricedenominator, double inGeneralnumerator, double inGeneraldenominator, string icBloombergcode, string icCusipcode, string icSeedolcode, string icReuterscode, int inCommodityT2T, string icExcludeSTT, string icExchstockdetail, int inRssFee, int inagricommodity, string icnowcommoditygroup, int inphysical, string icshortscripname, string icexchangetoken, string icclearingcode, string UserAction, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					// Arguments are forwarded in declaration order. idexpirydate is passed as
-					// given, with no time zone or Kind conversion.
-					base.Channel.SetDerivativeMarketOpr(icinternalcode, icscripname, icscripcode, icdemat, icinstrutype, inmultiplier, idexpirydate, infoperiod, iccashsearchcode, inbaseunit, icunitofmeasurement, icunitoftrading, intradeablelot, inpricenumerator, inpricedenominator, inGeneralnumerator, inGeneraldenominator, icBloombergcode, icCusipcode, icSeedolcode, icReuterscode, inCommodityT2T, icExcludeSTT, icExchstockdetail, inRssFee, inagricommodity, icnowcommoditygroup, inphysical, icshortscripname, icexchangetoken, icclearingcode, UserAction);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    public void SearchDerivativeMarketAsync(string lcSearchstring, string lcSubString, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.SearchDerivativeMarket(lcSearchstring, lcSubString);
-				}
-				catch (System.Exception e) {
-					throw e;
-				} });
-		}
-    public void GetBrowseExchangeDetailsAsync(string code, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(delegate () {
-				try {
-					base.Channel.GetBrowseExchangeDetails(code);
 				}
 				catch (System.Exception e) {
 					throw e;

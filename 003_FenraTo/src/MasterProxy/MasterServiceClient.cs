@@ -1,8 +1,6 @@
 namespace FenraTo.MasterProxy {
     
     
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraTo.MasterProxy.MasterService>, FenraTo.MasterProxy.MasterService {
         
         private System.EventHandler<FenraTo.MasterProxy.CreateFirmCompletedEventArgs> CreateFirmOperationCompleted;
@@ -620,8 +618,6 @@ namespace FenraTo.MasterProxy {
         private System.EventHandler<FenraTo.MasterProxy.GetExcelCmsBankCompletedEventArgs> GetExcelCmsBankOperationCompleted;
         
         private System.EventHandler<FenraTo.MasterProxy.CMSBankCompletedEventArgs> CMSBankOperationCompleted;
-        
-        private System.EventHandler<FenraTo.MasterProxy.ModifyDataOperationCompletedEventArgs> ModifyDataOperationCompleted;
         
         private System.EventHandler<FenraTo.MasterProxy.getBankCodeDetailsCompletedEventArgs> getBankCodeDetailsOperationCompleted;
         

@@ -1,6 +1,4 @@
 namespace FenraTo.UtilityServiceProxy {
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
     public partial class UtilityServiceClient : System.ServiceModel.ClientBase<UtilityService>, UtilityService {
 
         public void SaveChequeSetupAsync(System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lst, System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lstBank, System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lstBranch, bool isGlobalSetting, object userState = null) {
@@ -185,26 +183,6 @@ namespace FenraTo.UtilityServiceProxy {
 
         public void GetDealerclmappingAsync(Model.ClientDealerMappingParamSC mMappingParamSC, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => this.GetDealerclmappingWorker(mMappingParamSC, userState));
-        }
-
-        public void InvclientParticipantcodeAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreProvider, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvclientParticipantcodeWorker(tcFilepath, tnEntireclient, tcClientlike, tnOnlyactiveclient, tcFirmfilter, tcVersionnumber, tlOmnesysfile, tnTimeselection, tdStartdate, tdEnddate, tnIgnoreProvider, userState));
-        }
-
-        public void InvautoSqroffenabledAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreProvider, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvautoSqroffenabledWorker(tcFilepath, tnEntireclient, tcClientlike, tnOnlyactiveclient, tcFirmfilter, tcVersionnumber, tlOmnesysfile, tnTimeselection, tdStartdate, tdEnddate, tnIgnoreProvider, userState));
-        }
-
-        public void InvclientsegmentenabledAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, bool tlOmnesysfile, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlymodified, int tnIgnoreprovider, int tnIncludeIPO, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.InvclientsegmentenabledWorker(tcFilepath, tnEntireclient, tcClientlike, tnOnlyactiveclient, tcFirmfilter, tcVersionnumber, tlOmnesysfile, tnTimeselection, tdStartdate, tdEnddate, tnOnlymodified, tnIgnoreprovider, tnIncludeIPO, userState));
-        }
-
-        public void btstinfoAsync(string tcFilepath, int tnEntireclient, string tcClientlike, int tnOnlyactiveclient, string tcFirmfilter, string tcVersionnumber, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirm, bool tlOmnesysfile, int tnIgnoreProvider, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.btstinfoWorker(tcFilepath, tnEntireclient, tcClientlike, tnOnlyactiveclient, tcFirmfilter, tcVersionnumber, tnTimeselection, tdStartdate, tdEnddate, tnIgnorefirm, tlOmnesysfile, tnIgnoreProvider, userState));
-        }
-
-        public void NowinactiveclientAsync(string tcFilepath, int tnIgnorefirm, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, bool tlOmnesysfile, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.NowinactiveclientWorker(tcFilepath, tnIgnorefirm, tnEntiredate, tdStartdate, tdEnddate, tlOmnesysfile, userState));
         }
     }
 }

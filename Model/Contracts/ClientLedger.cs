@@ -1,0 +1,121 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ClientLedger
+    {
+        [DataMember]
+        public bool NSELECT { get; set; }
+
+        [DataMember]
+        public string CIDEXIST { get; set; }
+
+        [DataMember]
+        public int NFUNDSETTLE { get; set; }
+
+        [DataMember]
+        public int NSECSETTLE { get; set; }
+
+        [DataMember]
+        public string CCLIENTCODE { get; set; }
+
+        [DataMember]
+        public string NCOLLATERAL { get; set; }
+
+        [DataMember]
+        public string NCREDITMARGIN { get; set; }
+
+        [DataMember]
+        public string NCURBALANCE { get; set; }
+
+        [DataMember]
+        public string NPLEDGEVALUE { get; set; }
+
+        [DataMember]
+        public string NSECURITYVALUE { get; set; }
+
+        [DataMember]
+        public string NSTOCKPAYIN { get; set; }
+
+        [DataMember]
+        public string CBRANCHCODE { get; set; }
+
+        [DataMember]
+        public string CCLIENTNAME { get; set; }
+
+        [DataMember]
+        public string CACTIVE { get; set; }
+
+        [DataMember]
+        public string NFUNDRETAIN { get; set; }
+
+        [DataMember]
+        public string NFUNDSETTLECHECK { get; set; }
+
+        [DataMember]
+        public string NMARGINAFTERPLEDGE { get; set; }
+
+        [DataMember]
+        public string NSECBEFORE { get; set; }
+
+        [DataMember]
+        public string NTOTALBALANCE { get; set; }
+
+        [DataMember]
+        public string nBalancemargin { get; set; }
+
+        [DataMember]
+        public string CDEALERCODE { get; set; }
+
+        [DataMember]
+        public int NAPPROVEDADHOC { get; set; }
+
+        [DataMember]
+        public int NSETTLEAMT { get; set; }
+
+        [DataMember]
+        public string nDoneTransaction { get; set; }
+
+        [DataMember]
+        public string nSebi10000retain { get; set; }
+
+        [DataMember]
+        public string CBRANCHNAME { get; set; }
+
+        [DataMember]
+        public string CFAMILYCODE { get; set; }
+
+        [DataMember]
+        public string CINTRODUCER { get; set; }
+
+        [DataMember]
+        public string CRELATIONSHIPCODE { get; set; }
+
+        [DataMember]
+        public string CROCODE { get; set; }
+
+        [DataMember]
+        public string CRONAME { get; set; }
+
+        [DataMember]
+        public string CSUBFAMILY { get; set; }
+
+        [DataMember]
+        public string CTEAMLEADER { get; set; }
+
+        [DataMember]
+        public string CTERMCODE { get; set; }
+
+        [DataMember]
+        public string CZOCODE { get; set; }
+
+        [DataMember]
+        public string CZONAME { get; set; }
+
+        [DataMember]
+        public string NCURRENTBALANCE { get; set; }
+    }
+}

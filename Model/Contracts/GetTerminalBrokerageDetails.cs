@@ -1,0 +1,22 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetTerminalBrokerageDetails
+    {
+        [DataMember]
+        public int BROKRATE { get; set; }
+
+        [DataMember]
+        public string BROKRS { get; set; }
+
+        [DataMember]
+        public int ENDRS { get; set; }
+
+        [DataMember]
+        public double STARTS { get; set; }
+    }
+}

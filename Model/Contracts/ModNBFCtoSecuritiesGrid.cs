@@ -1,0 +1,28 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ModNBFCtoSecuritiesGrid
+    {
+        [DataMember]
+        public sbyte totalDrBalance { get; set; }
+
+        [DataMember]
+        public sbyte NMAXIMUMALLOWED { get; set; }
+
+        [DataMember]
+        public sbyte paymentRatio { get; set; }
+
+        [DataMember]
+        public int limitAllowed { get; set; }
+
+        [DataMember]
+        public int limitSanctioned { get; set; }
+
+        [DataMember]
+        public string SaveFlag { get; set; }
+    }
+}

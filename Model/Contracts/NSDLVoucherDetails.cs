@@ -1,0 +1,85 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class NSDLVoucherDetails
+    {
+        [DataMember]
+        public string NFEESCODE { get; set; }
+
+        [DataMember]
+        public string CCLIENTBOID { get; set; }
+
+        [DataMember]
+        public decimal NCREDITAMOUNT { get; set; }
+
+        [DataMember]
+        public decimal NDEBITAMOUNT { get; set; }
+
+        [DataMember]
+        public DateTime BILLDATE { get; set; }
+
+        [DataMember]
+        public string CVOUCHERNUMBER { get; set; }
+
+        [DataMember]
+        public string DCASHBANKDATE { get; set; }
+
+        [DataMember]
+        public DateTime DENDTRANSACTIONDATE { get; set; }
+
+        [DataMember]
+        public DateTime DSTARTTRANSACTIONDATE { get; set; }
+
+        [DataMember]
+        public decimal NJOURNALCREDIT { get; set; }
+
+        [DataMember]
+        public decimal NJOURNALDEBIT { get; set; }
+
+        [DataMember]
+        public string CJOURNALVOUCHER { get; set; }
+
+        [DataMember]
+        public string DJOURNALDATE { get; set; }
+
+        [DataMember]
+        public decimal NCHARGES { get; set; }
+
+        [DataMember]
+        public decimal NQUANTITY { get; set; }
+
+        [DataMember]
+        public decimal NSDLCHARGE { get; set; }
+
+        [DataMember]
+        public decimal NVALUE { get; set; }
+
+        [DataMember]
+        public string CACCOUNTCODE { get; set; }
+
+        [DataMember]
+        public string CACCOUNTNAME { get; set; }
+
+        [DataMember]
+        public string CBANKACCOUNTNUMBER { get; set; }
+
+        [DataMember]
+        public string CBANKCODE { get; set; }
+
+        [DataMember]
+        public string CDEBITCREDIT { get; set; }
+
+        [DataMember]
+        public string CISIN { get; set; }
+
+        [DataMember]
+        public string CISINNAME { get; set; }
+
+        [DataMember]
+        public string CRECEIPTCHEQUENO { get; set; }
+    }
+}

@@ -1,0 +1,22 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class PrePrintedCommonContractSC
+    {
+        [DataMember]
+        public bool NSelect { get; set; }
+
+        [DataMember]
+        public string BRANCHCODE { get; set; }
+
+        [DataMember]
+        public string cExchCode { get; set; }
+
+        [DataMember]
+        public string Branch_Name { get; set; }
+    }
+}
