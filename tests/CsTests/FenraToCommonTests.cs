@@ -1,6 +1,7 @@
 using System.Collections.Generic;
 using System.Linq;
 using FenraTo.AuditReport;
+using FenraTo.DraleVik;
 using Xunit;
 
 namespace CsTests
@@ -25,6 +26,23 @@ namespace CsTests
 
             List<ListClass> byStr5 = rows.Distinct(new EqualityComparer1()).ToList();
             Assert.Equal(new[] { "A:x", "A:y" }, byStr5.Select(r => r.Str1 + ":" + r.Str5));
+        }
+
+        // The bank upload mode list offers each member of BankUploadModeSC with its Description as
+        // the text and its name (not its number) as the value.
+        [Fact]
+        public void BankUploadModesListNamesWithDescriptions()
+        {
+            var modes = new BankUploadMode().BankUploadMod;
+
+            Assert.Equal(new[] { "Cheque", "PGP", "Transfer", "RTGS", "NEFT" }, modes.Select(m => m.CValueMember));
+            Assert.Equal("Fund Transfer", modes.Single(m => m.CValueMember == "Transfer").DisplayMember);
+        }
+
+        [Fact]
+        public void EnumSourceRefusesATypeThatIsNoEnum()
+        {
+            Assert.Throws<System.ArgumentException>(() => BankUploadMode.GetEnumSOurce<string>());
         }
     }
 }
