@@ -29,7 +29,7 @@ namespace Model
         public double nBankreco { get; set; }
 
         [DataMember]
-        public string transactionDate { get; set; }
+        public DateTime transactionDate { get; set; }
 
         [DataMember]
         public string cVouchernumber { get; set; }

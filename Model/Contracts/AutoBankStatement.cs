@@ -23,7 +23,7 @@ namespace Model
         public decimal nDebitamount { get; set; }
 
         [DataMember]
-        public string transactionDate { get; set; }
+        public DateTime transactionDate { get; set; }
 
         [DataMember]
         public double nBankreco { get; set; }

@@ -23,7 +23,7 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public ushort NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
         public ulong NSETTLEMENT { get; set; }

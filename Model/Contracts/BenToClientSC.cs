@@ -11,7 +11,7 @@ namespace Model
         public double PERMITQTY { get; set; }
 
         [DataMember]
-        public double? PERMITQTYORIG { get; set; }
+        public double PERMITQTYORIG { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }

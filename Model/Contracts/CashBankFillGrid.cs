@@ -17,7 +17,7 @@ namespace Model
         public string DrCr { get; set; }
 
         [DataMember]
-        public string bImage { get; set; }
+        public byte[] bImage { get; set; }
 
         [DataMember]
         public string AcCode { get; set; }

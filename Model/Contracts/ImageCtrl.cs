@@ -8,6 +8,6 @@ namespace Model
     public class ImageCtrl
     {
         [DataMember]
-        public string bImage { get; set; }
+        public byte[] bImage { get; set; }
     }
 }

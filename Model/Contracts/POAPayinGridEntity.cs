@@ -8,7 +8,7 @@ namespace Model
     public class POAPayinGridEntity
     {
         [DataMember]
-        public double? NSTKPICKUP { get; set; }
+        public double NSTKPICKUP { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }

@@ -29,7 +29,7 @@ namespace Model
         public string DENDDATE { get; set; }
 
         [DataMember]
-        public string DSTARTDATE { get; set; }
+        public DateTime DSTARTDATE { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }

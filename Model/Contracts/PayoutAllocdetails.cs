@@ -8,7 +8,7 @@ namespace Model
     public class PayoutAllocdetails
     {
         [DataMember]
-        public double NBENTRANSFER { get; set; }
+        public double? NBENTRANSFER { get; set; }
 
         [DataMember]
         public double? NPICKUP { get; set; }
@@ -23,15 +23,15 @@ namespace Model
         public string CBENDPID { get; set; }
 
         [DataMember]
-        public int NDELQTY { get; set; }
+        public int? NDELQTY { get; set; }
 
         [DataMember]
-        public int NHOLD { get; set; }
+        public int? NHOLD { get; set; }
 
         [DataMember]
-        public int NINTERRETENTION { get; set; }
+        public int? NINTERRETENTION { get; set; }
 
         [DataMember]
-        public int NTOBEGIVEN { get; set; }
+        public int? NTOBEGIVEN { get; set; }
     }
 }

@@ -17,7 +17,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public double VALLAN { get; set; }
+        public int VALLAN { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }

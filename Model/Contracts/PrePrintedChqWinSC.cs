@@ -1,0 +1,8 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+[DataContract]
+public class PrePrintedChqWinSC
+{
+}
