@@ -26,6 +26,6 @@ namespace Model
         public int NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public ulong NSETTLEMENT { get; set; }
+        public int NSETTLEMENT { get; set; }
     }
 }

@@ -17,7 +17,7 @@ namespace Model
         public string CMODEOFTRANSFER { get; set; }
 
         [DataMember]
-        public int NCRBAL { get; set; }
+        public double NCRBAL { get; set; }
 
         [DataMember]
         public double NAMTREQUEST { get; set; }
@@ -29,7 +29,7 @@ namespace Model
         public int NCRAPPROVEDWITHOUTADHOC { get; set; }
 
         [DataMember]
-        public sbyte NTILLDATEBAL { get; set; }
+        public double NTILLDATEBAL { get; set; }
 
         [DataMember]
         public bool lTaxable { get; set; }

@@ -8,13 +8,13 @@ namespace Model
     public class ModNBFCtoSecuritiesGrid
     {
         [DataMember]
-        public sbyte totalDrBalance { get; set; }
+        public double totalDrBalance { get; set; }
 
         [DataMember]
-        public sbyte NMAXIMUMALLOWED { get; set; }
+        public double NMAXIMUMALLOWED { get; set; }
 
         [DataMember]
-        public sbyte paymentRatio { get; set; }
+        public double paymentRatio { get; set; }
 
         [DataMember]
         public int limitAllowed { get; set; }

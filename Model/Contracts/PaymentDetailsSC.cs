@@ -26,7 +26,7 @@ namespace Model
         public int NCHEQUETO { get; set; }
 
         [DataMember]
-        public string DENDDATE { get; set; }
+        public DateTime DENDDATE { get; set; }
 
         [DataMember]
         public DateTime DSTARTDATE { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string ClientID { get; set; }
 
         [DataMember]
-        public int Status { get; set; }
+        public string Status { get; set; }
 
         [DataMember]
         public string OptionName { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string CGROUPCODE { get; set; }
 
         [DataMember]
-        public string CSTATUS { get; set; }
+        public int CSTATUS { get; set; }
 
         [DataMember]
         public string CSUBBROKCODE2 { get; set; }

@@ -38,13 +38,13 @@ namespace Model
         public string Fibsacct { get; set; }
 
         [DataMember]
-        public sbyte Finamt { get; set; }
+        public double Finamt { get; set; }
 
         [DataMember]
-        public sbyte Finamt1 { get; set; }
+        public double Finamt1 { get; set; }
 
         [DataMember]
-        public sbyte Finamt2 { get; set; }
+        public double Finamt2 { get; set; }
 
         [DataMember]
         public int nSource { get; set; }
