@@ -17,7 +17,7 @@ namespace Model
         public string ReportCode { get; set; }
 
         [DataMember]
-        public int Status { get; set; }
+        public string Status { get; set; }
 
         [DataMember]
         public string BookType { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public int CSENDSTATUS { get; set; }
+        public string CSENDSTATUS { get; set; }
 
         [DataMember]
         public string FILELOCATION { get; set; }
@@ -68,7 +68,7 @@ namespace Model
         public string SoftECRequired { get; set; }
 
         [DataMember]
-        public int Status { get; set; }
+        public string Status { get; set; }
 
         [DataMember]
         public string VersionNumber { get; set; }

@@ -282,5 +282,15 @@ namespace Model
 
         [DataMember]
         public DateTime transactionDate { get; set; }
+
+        public OdinMarginUpload()
+        {
+        }
+
+        /// <summary>A copy of the given criteria (an empty one when null).</summary>
+        public OdinMarginUpload(OdinMarginUpload source)
+        {
+            ListHelper.copyObject(this, source);
+        }
     }
 }

@@ -14,7 +14,7 @@ namespace Model
         public string RptCode { get; set; }
 
         [DataMember]
-        public int Status { get; set; }
+        public string Status { get; set; }
 
         [DataMember]
         public string OperationType { get; set; }

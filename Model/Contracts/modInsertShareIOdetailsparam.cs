@@ -142,10 +142,10 @@ namespace Model
             set { SetValue(ref m_Qty, value, "Qty"); }
         }
 
-        private int m_Qty2;
+        private double? m_Qty2;
 
         [DataMember]
-        public int Qty2
+        public double? Qty2
         {
             get { return m_Qty2; }
             set { SetValue(ref m_Qty2, value, "Qty2"); }

@@ -11,7 +11,7 @@ namespace Model
         public string CGROUPCODE { get; set; }
 
         [DataMember]
-        public int CSTATUS { get; set; }
+        public string CSTATUS { get; set; }
 
         [DataMember]
         public string CSUBBROKCODE2 { get; set; }

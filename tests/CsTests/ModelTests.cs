@@ -102,5 +102,16 @@ namespace CsTests
 
             Assert.Equal("BRANCHCODE", changed);
         }
+
+        [Fact]
+        public void OdinMarginUpload_CopyConstructorTakesTheCriteriaOfTheSource()
+        {
+            var source = new OdinMarginUpload { transactionDate = new System.DateTime(2024, 3, 31) };
+
+            var copy = new OdinMarginUpload(source);
+            source.transactionDate = new System.DateTime(2024, 4, 1);
+
+            Assert.Equal(new System.DateTime(2024, 3, 31), copy.transactionDate);
+        }
     }
 }
