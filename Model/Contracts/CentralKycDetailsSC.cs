@@ -107,7 +107,7 @@ namespace Model
         public string UidaadharSH { get; set; }
 
         [DataMember]
-        public DateTime? dtdeclaration { get; set; }
+        public DateTime dtdeclaration { get; set; }
 
         [DataMember]
         public string CfatherhusbandnameFH { get; set; }

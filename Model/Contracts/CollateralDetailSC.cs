@@ -14,7 +14,7 @@ namespace Model
         public DateTime? DCOLRECDATE { get; set; }
 
         [DataMember]
-        public DateTime? DEXPIRYDATE { get; set; }
+        public DateTime DEXPIRYDATE { get; set; }
 
         [DataMember]
         public string CSCRIPCODE { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public int NQUANTITY { get; set; }
 
         [DataMember]
-        public double NCOLLVALUE { get; set; }
+        public int NCOLLVALUE { get; set; }
 
         [DataMember]
         public string CSCRIPNAME { get; set; }

@@ -11,10 +11,10 @@ namespace Model
         public bool IsReadOnly { get; set; }
 
         [DataMember]
-        public DateTime? Dpoadatefunds { get; set; }
+        public DateTime Dpoadatefunds { get; set; }
 
         [DataMember]
-        public DateTime? Dpoadatesecs { get; set; }
+        public DateTime Dpoadatesecs { get; set; }
 
         [DataMember]
         public string cChargeCode { get; set; }

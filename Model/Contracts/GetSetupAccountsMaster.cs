@@ -14,7 +14,7 @@ namespace Model
         public string FIBSACCT { get; set; }
 
         [DataMember]
-        public int? NRECORDNO { get; set; }
+        public int NRECORDNO { get; set; }
 
         [DataMember]
         public string ACCTTYPE { get; set; }

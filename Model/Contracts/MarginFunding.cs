@@ -17,7 +17,7 @@ namespace Model
         public string CMODEOFTRANSFER { get; set; }
 
         [DataMember]
-        public int NCRBAL { get; set; }
+        public double NCRBAL { get; set; }
 
         [DataMember]
         public double NAMTREQUEST { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string CMENUIN { get; set; }
 
         [DataMember]
-        public bool? MENUFLAG { get; set; }
+        public bool MENUFLAG { get; set; }
 
         [DataMember]
         public long NASPUNIQUEID { get; set; }

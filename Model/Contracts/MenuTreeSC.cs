@@ -14,7 +14,7 @@ namespace Model
         public int naspuniqueid { get; set; }
 
         [DataMember]
-        public bool? crestrict { get; set; }
+        public bool crestrict { get; set; }
 
         [DataMember]
         public string CBACKGROUND { get; set; }

@@ -26,7 +26,7 @@ namespace Model
         public string CGIVDEPOSITORY { get; set; }
 
         [DataMember]
-        public string DTRANSFERDATE { get; set; }
+        public DateTime? DTRANSFERDATE { get; set; }
 
         [DataMember]
         public string CDPID { get; set; }

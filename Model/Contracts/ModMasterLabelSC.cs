@@ -20,9 +20,9 @@ namespace Model
         public string CLABELIDENTIFIER { get; set; }
 
         [DataMember]
-        public string DENDFROM { get; set; }
+        public DateTime DENDFROM { get; set; }
 
         [DataMember]
-        public string DSTARTFROM { get; set; }
+        public DateTime DSTARTFROM { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class NotionalProfitLossDerEntity
     {
         [DataMember]
-        public int? DelQty { get; set; }
+        public int DelQty { get; set; }
 
         [DataMember]
         public string ClientCode { get; set; }

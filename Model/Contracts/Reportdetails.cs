@@ -11,13 +11,13 @@ namespace Model
         public string ReportCode { get; set; }
 
         [DataMember]
-        public string Strtfinancial { get; set; }
+        public DateTime? Strtfinancial { get; set; }
 
         [DataMember]
-        public string Transdt { get; set; }
+        public DateTime? Transdt { get; set; }
 
         [DataMember]
-        public string Endfinancial { get; set; }
+        public DateTime? Endfinancial { get; set; }
 
         [DataMember]
         public bool CheckSelctn { get; set; }

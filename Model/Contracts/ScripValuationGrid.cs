@@ -20,7 +20,7 @@ namespace Model
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public DateTime? DVALIDITYDATE { get; set; }
+        public DateTime DVALIDITYDATE { get; set; }
 
         [DataMember]
         public int NDELRECORD { get; set; }

@@ -23,7 +23,7 @@ namespace Model
         public string GROUPNAME { get; set; }
 
         [DataMember]
-        public string BillDate { get; set; }
+        public DateTime? BillDate { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public DateTime? ENDDATE { get; set; }
 
         [DataMember]
-        public DateTime? EFFDATE { get; set; }
+        public DateTime EFFDATE { get; set; }
 
         [DataMember]
         public string CACPOSTING { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string CFINALMESSAGE { get; set; }
 
         [DataMember]
-        public string DCHEQUEDATE { get; set; }
+        public DateTime? DCHEQUEDATE { get; set; }
 
         [DataMember]
         public string txtFINALMESSAGE { get; set; }

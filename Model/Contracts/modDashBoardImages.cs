@@ -20,6 +20,6 @@ namespace Model
         public string cFileUrl { get; set; }
 
         [DataMember]
-        public string dFileDate { get; set; }
+        public DateTime? dFileDate { get; set; }
     }
 }

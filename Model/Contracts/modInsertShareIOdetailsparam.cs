@@ -142,10 +142,10 @@ namespace Model
             set { SetValue(ref m_Qty, value, "Qty"); }
         }
 
-        private double? m_Qty2;
+        private int m_Qty2;
 
         [DataMember]
-        public double? Qty2
+        public int Qty2
         {
             get { return m_Qty2; }
             set { SetValue(ref m_Qty2, value, "Qty2"); }

@@ -7,10 +7,10 @@ namespace Model
     [DataContract]
     public class modPledgeRequestparam : ModelBase<modPledgeRequestparam>
     {
-        private int? m_tnPledgeSerialno;
+        private int m_tnPledgeSerialno;
 
         [DataMember]
-        public int? tnPledgeSerialno
+        public int tnPledgeSerialno
         {
             get { return m_tnPledgeSerialno; }
             set { SetValue(ref m_tnPledgeSerialno, value, "tnPledgeSerialno"); }

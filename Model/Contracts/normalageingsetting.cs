@@ -23,7 +23,7 @@ namespace Model
         public string product { get; set; }
 
         [DataMember]
-        public double? amt { get; set; }
+        public double amt { get; set; }
 
         [DataMember]
         public string beneficiary { get; set; }
@@ -44,7 +44,7 @@ namespace Model
         public string fopayindate { get; set; }
 
         [DataMember]
-        public double? markclientinactiveabove { get; set; }
+        public double markclientinactiveabove { get; set; }
 
         [DataMember]
         public string segmentselect { get; set; }
