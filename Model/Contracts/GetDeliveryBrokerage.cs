@@ -8,7 +8,7 @@ namespace Model
     public class GetDeliveryBrokerage
     {
         [DataMember]
-        public int? NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string BROKDEFAULT { get; set; }
