@@ -26,10 +26,10 @@ namespace Model
         public int NCHEQUETO { get; set; }
 
         [DataMember]
-        public string DENDDATE { get; set; }
+        public DateTime DENDDATE { get; set; }
 
         [DataMember]
-        public string DSTARTDATE { get; set; }
+        public DateTime DSTARTDATE { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }
