@@ -17,6 +17,7 @@ namespace AppControls
     using System.Xml;
 
     using Microsoft.Win32;
+    using SaveFileDialog = Microsoft.Win32.SaveFileDialog;
     using DevExpress.Utils;
     using DevExpress.Xpf.Bars;
     using DevExpress.Xpf.Core;
@@ -77,7 +78,7 @@ namespace AppControls
 
         public byte[] TempSource;
 
-        private Microsoft.Win32.SaveFileDialog saveFileDialogReport;
+        private SaveFileDialog saveFileDialogReport;
 
         private PreviewKeyDownEventHandlerView previewKeyDownView;
 
@@ -125,7 +126,7 @@ namespace AppControls
             prevHeaderTemplate = null;
             DisposReq = true;
             excelPrintableControlLink = null;
-            saveFileDialogReport = new Microsoft.Win32.SaveFileDialog();
+            saveFileDialogReport = new SaveFileDialog();
             // Skipped in the designer
             if (DesignerProperties.GetIsInDesignMode(this))
             {

@@ -17,7 +17,7 @@ namespace AppControls
         /// <summary>
         /// FieldName stays null with this overload. A null FocusRowHadle means no row is given.
         /// </summary>
-        public ValidationSettings(string vErrorContent, object vValidationControl, int? vFocusRowHadle)
+        public ValidationSettings(string vErrorContent, object vValidationControl, int? vFocusRowHadle = null)
         {
             ValidationControl = vValidationControl;
             ErrorMessage = vErrorContent;
