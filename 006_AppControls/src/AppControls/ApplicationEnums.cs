@@ -337,7 +337,11 @@ namespace AppControls
         /// <summary>
         /// execute link
         /// </summary>
-        ExecuteLink
+        ExecuteLink,
+        /// <summary>
+        /// cancel pressed (BaseControl_FormStateChanged tests for it)
+        /// </summary>
+        CancelPressed
     }
 
     /// <summary>

@@ -12,6 +12,5 @@ namespace AppControls
 
         internal static string InternalError_On_BaseControl_BackEndInterface { get { throw new NotSupportedException(NotInSource); } }
         internal static string LoadingIndicatorText { get { throw new NotSupportedException(NotInSource); } }
-        internal static string DefaultToolTip { get { throw new NotSupportedException(NotInSource); } }
     }
 }
