@@ -15,7 +15,7 @@ namespace AppControls
     {
         static StringBuilder Analysis = new StringBuilder();
 
-        public static bool WriteErrorLog(Exception objException,string UserName,string FinancialYear ="")
+        public static bool WriteErrorLog(Exception objException,string UserName = "",string FinancialYear ="")
         {
            
 

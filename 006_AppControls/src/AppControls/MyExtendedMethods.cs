@@ -25,6 +25,15 @@ namespace AppControls
     //==================================
     {
         /// <summary>
+        /// True at design time. MyControlManager and MyValidationPanel call it; the source held no
+        /// body for it.
+        /// </summary>
+        public static bool IsInDesignTool(this FrameworkElement vElement)
+        {
+            return DesignerProperties.GetIsInDesignMode(vElement);
+        }
+
+        /// <summary>
         /// Two-way by default, so edits made in the control are written back to the named property
         /// on vSource as well as shown from it.
         /// </summary>
