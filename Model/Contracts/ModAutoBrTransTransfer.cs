@@ -32,7 +32,7 @@ namespace Model
         public double ORIGNALNFINAL_RAT1 { get; set; }
 
         [DataMember]
-        public string NTRADEABLELOT { get; set; }
+        public int NTRADEABLELOT { get; set; }
 
         [DataMember]
         public string NBROKPERCONTRACT { get; set; }
@@ -86,7 +86,7 @@ namespace Model
         public double NPRICEDENOMINATOR { get; set; }
 
         [DataMember]
-        public string NPRICENUMERATOR { get; set; }
+        public int NPRICENUMERATOR { get; set; }
 
         [DataMember]
         public string NTRANSACTION { get; set; }
@@ -137,10 +137,10 @@ namespace Model
         public string NPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string NSUBTRANSACTION { get; set; }
+        public long NSUBTRANSACTION { get; set; }
 
         [DataMember]
-        public string NREPLACEPRODCODE { get; set; }
+        public int NREPLACEPRODCODE { get; set; }
 
         [DataMember]
         public string CNET4 { get; set; }

@@ -248,7 +248,7 @@ namespace Model
         public DateTime cashPayinDate { get; set; }
 
         [DataMember]
-        public string financialDate { get; set; }
+        public DateTime financialDate { get; set; }
 
         [DataMember]
         public int grossCheck { get; set; }
@@ -269,7 +269,7 @@ namespace Model
         public string tcFilepath { get; set; }
 
         [DataMember]
-        public string tdCommoditydate { get; set; }
+        public DateTime tdCommoditydate { get; set; }
 
         [DataMember]
         public DateTime tdPoadate { get; set; }
@@ -281,6 +281,6 @@ namespace Model
         public int tnAboveage { get; set; }
 
         [DataMember]
-        public string transactionDate { get; set; }
+        public DateTime transactionDate { get; set; }
     }
 }

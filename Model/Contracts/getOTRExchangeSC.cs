@@ -8,7 +8,7 @@ namespace Model
     public class getOTRExchangeSC
     {
         [DataMember]
-        public decimal NOURQUANTITY { get; set; }
+        public double NOURQUANTITY { get; set; }
 
         [DataMember]
         public double NEXCHVALUE { get; set; }
