@@ -634,7 +634,7 @@ namespace AppControls
                     mBitmapSource.PixelWidth != 0)
                 {
                     mImageZoom = new MyZoom();
-                    mImageZoom.imgControl.Source = image.Source;
+                    mImageZoom.imgZoom.Source = image.Source;
 
                     // Opens modally, so the caller waits here until the viewer window is closed.
                     mImageZoom.Height = 600;
@@ -675,7 +675,7 @@ namespace AppControls
 
             if (mImageZoom != null)
             {
-                mImageZoom.imgControl.Source = null;
+                mImageZoom.imgZoom.Source = null;
                 mImageZoom.Dispose();
             }
             mImageZoom = null;
