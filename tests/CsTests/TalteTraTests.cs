@@ -59,5 +59,28 @@ namespace CsTests
         {
             Assert.Throws<FormatException>(() => CommonMethod.DateFormat("1/5/2020"));
         }
+            [Fact]
+        public void FormatField_ValueCellDropsAngleBracketsAndTrims()
+        {
+            Assert.Equal(@"<cell ss:StyleID=""s1"" ss:Type=""String"">ab</cell>", ExportToExcel.FormatField(" <a>b ", "FVALUE", "s1"));
+        }
+
+        [Fact]
+        public void FormatField_DateCellUsesDashesAndDropsMidnight()
+        {
+            Assert.Equal(@"<cell ss:StyleID=""sD""><Data ss:Type=""DateTime"">2020-01-05</Data></cell>", ExportToExcel.FormatField("2020/01/05 00:00:00", "DATE", "s1"));
+        }
+
+        [Fact]
+        public void FormatField_OtherFormatReturnsTheValueUnchanged()
+        {
+            Assert.Equal(" <x> ", ExportToExcel.FormatField(" <x> ", "TXT", "s1"));
+        }
+
+        [Fact]
+        public void NumberFormatField_ValueCellIsANumberKeepingBrackets()
+        {
+            Assert.Equal(@"<cell ss:StyleID=""n"" ss:Type=""Number""><1></cell>", ExportToExcel.NumberFormatField(" <1> ", "FVALUE", "n"));
+        }
     }
 }
