@@ -88,7 +88,7 @@ namespace DevExpress.Xpf.Charts
     public partial class Diagram3DAnimation
     {
         public System.Collections.ObjectModel.ObservableCollection<object> Actions { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
-        public System.Windows.Media.Media3D.Quaternion InitialRotation { get; set; }
+        public DevExpress.Xpf.Charts.AnimationRotation InitialRotation { get; set; }
         public double InitialZoomPercent { get; set; }
     }
 
@@ -114,7 +114,7 @@ namespace DevExpress.Xpf.Charts
 
     public partial class Diagram3DRotationAction
     {
-        public System.Windows.Media.Media3D.Quaternion Rotation { get; set; }
+        public DevExpress.Xpf.Charts.AnimationRotation Rotation { get; set; }
     }
 
     public partial class Bar3DModelsProvider
@@ -194,10 +194,6 @@ namespace DevExpress.Xpf.Charts
     }
 
     public partial class SeriesPoint
-    {
-    }
-
-    public partial class SeriesSeriesPointsAction
     {
     }
 }

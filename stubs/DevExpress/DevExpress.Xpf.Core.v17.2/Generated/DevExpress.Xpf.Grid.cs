@@ -248,7 +248,7 @@ namespace DevExpress.Xpf.Grid
         public object OldRow { get; set; }
     }
 
-    public partial class ColumnBase : DevExpress.Xpf.Grid.BaseColumn
+    public partial class ColumnBase : DevExpress.Xpf.Grid.BaseColumn, DevExpress.Data.IDataColumnInfo
     {
         public System.Windows.Controls.ControlTemplate DisplayTemplate { get; set; }
         public System.Collections.ObjectModel.ObservableCollection<object> TotalSummaries { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();

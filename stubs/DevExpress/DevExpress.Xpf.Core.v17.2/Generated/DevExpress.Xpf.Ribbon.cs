@@ -14,7 +14,6 @@ namespace DevExpress.Xpf.Ribbon
     {
         public object ControlPane { get; set; }
         public object Content { get; set; }
-        public virtual void OnIsSelectedChanged(bool oldValue) { }
     }
 
     [System.Windows.Markup.ContentProperty("Items")]
@@ -56,7 +55,6 @@ namespace DevExpress.Xpf.Ribbon
     public partial class BackstageViewControl : System.Windows.Controls.Control
     {
         public void Close() { }
-        public virtual void OnSelectedTabChanged(DevExpress.Xpf.Ribbon.BackstageTabItem oldValue) { }
         public System.Collections.ObjectModel.ObservableCollection<object> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 

@@ -193,7 +193,7 @@ namespace DevExpress.Xpf.Editors.ExpressionEditor
         public ExpressionEditorControl(DevExpress.Data.IDataColumnInfo column) { }
     }
 
-    public abstract class ExpressionEditorCreatedEventArgsBase : RoutedEventArgs
+    public abstract partial class ExpressionEditorCreatedEventArgsBase : RoutedEventArgs
     {
         protected ExpressionEditorCreatedEventArgsBase(RoutedEvent id, DevExpress.Data.IDataColumnInfo column, DevExpress.Data.Controls.ExpressionEditor.ExpressionEditorContext context) : base(id) { Column = column; }
         public DevExpress.Data.IDataColumnInfo Column { get; }

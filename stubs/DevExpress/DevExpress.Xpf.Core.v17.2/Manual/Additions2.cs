@@ -118,3 +118,146 @@ namespace DevExpress.DocumentServices.ServiceModel.Client
         public ReportServiceClient(IAsyncReportService channel) { }
     }
 }
+
+namespace DevExpress.Xpf.Ribbon
+{
+    public partial class BackstageTabItem
+    {
+        protected virtual void OnIsSelectedChanged(bool oldValue) { }
+    }
+
+    public partial class BackstageViewControl
+    {
+        protected virtual void OnSelectedTabChanged(BackstageTabItem oldValue) { }
+    }
+}
+
+namespace DevExpress.Xpf.Bars
+{
+    [System.Windows.Markup.ContentProperty("Gallery")]
+    public class GalleryControl : Control
+    {
+        public Gallery Gallery { get; set; }
+    }
+
+    public partial class Gallery
+    {
+        public event GalleryItemEventHandler ItemClick;
+        public int ColCount { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class TableView
+    {
+        public bool AllowColumnsHighlighting { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public enum SelectionState { None }
+
+    public enum BestFitArea { All }
+
+    public partial class TableView
+    {
+        public bool AllowCascadeUpdate { get; set; }
+        public bool AllowConditionalFormattingMenu { get; set; }
+        public bool AllowConditionalFormattingManager { get; set; }
+        public BestFitArea BestFitArea { get; set; }
+        public int BestFitMaxRowCount { get; set; }
+        public bool IsColumnChooserVisible { get; set; }
+        public bool ShowCriteriaInAutoFilterRow { get; set; }
+        public Style RowStyle { get; set; }
+        public void ShowColumnChooser() { }
+        public object GetFocusedRowCellValue(object column) { return null; }
+        protected void RaiseValidateRow(GridRowValidationEventArgs e) { }
+    }
+}
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class TextEdit
+    {
+        public ScrollBarVisibility VerticalScrollBarVisibility { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Editors.ExpressionEditor
+{
+    public partial class ExpressionEditorCreatedEventArgsBase
+    {
+        public ExpressionEditorMode ExpressionEditorMode { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Editors.ExpressionEditor.Native
+{
+    public static class ExpressionEditorHelper
+    {
+        public static void ShowExpressionEditor(ExpressionEditorCreatedEventArgsBase args, ExpressionEditorDialogClosedDelegate onClosed, FrameworkElement owner) { }
+    }
+}
+
+namespace DevExpress.Xpf.Ribbon
+{
+    public partial class BackstageViewControl
+    {
+        public event RibbonPropertyChangedEventHandler SelectedTabChanged;
+    }
+}
+
+namespace DevExpress.Xpf.Charts
+{
+    public enum HorizontalPosition { Right }
+
+    public enum VerticalPosition { Bottom }
+
+    public enum PrintSizeMode { ProportionalZoom }
+
+    public enum AnimationRotationOrder { YZX }
+
+    public class AnimationRotation
+    {
+        public double AngleX { get; set; }
+        public double AngleY { get; set; }
+        public AnimationRotationOrder Order { get; set; }
+    }
+
+    public partial class Legend
+    {
+        public HorizontalPosition HorizontalPosition { get; set; }
+        public VerticalPosition VerticalPosition { get; set; }
+        public Orientation Orientation { get; set; }
+    }
+
+    public partial class SeriesPoint : DependencyObject
+    {
+    }
+}
+
+namespace DevExpress.Xpf.Printing
+{
+    public enum ZoomFitMode { PageWidth }
+
+    public class ZoomFitModeItem
+    {
+        public ZoomFitModeItem(ZoomFitMode fitMode) { FitMode = fitMode; }
+        public ZoomFitMode FitMode { get; }
+    }
+
+    public partial class ReportServicePreviewModel
+    {
+        public object ZoomMode { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Core
+{
+    public static class WorkspaceManager
+    {
+        public static IWorkspaceManager GetWorkspaceManager(DependencyObject target) { return null; }
+    }
+}
