@@ -29,7 +29,7 @@ namespace Model
         public int NCRAPPROVEDWITHOUTADHOC { get; set; }
 
         [DataMember]
-        public sbyte NTILLDATEBAL { get; set; }
+        public double NTILLDATEBAL { get; set; }
 
         [DataMember]
         public bool lTaxable { get; set; }
