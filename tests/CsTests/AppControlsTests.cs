@@ -118,5 +118,15 @@ namespace CsTests
             Assert.Null(item.Stream);
             Assert.False(stream.CanRead);
         }
+            [Fact]
+        public void LDErrorWriter_AppendsTitleMessageAndTraceToAllLogs()
+        {
+            string message = "ld " + Guid.NewGuid();
+            LDErrorWriter.WriteToErrorLog(message, "trace1", "title1");
+            string text = File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory + "ErrLogs\\ALLlogs.csv");
+            Assert.Contains("TITLE                  : title1", text);
+            Assert.Contains("Error Message          : " + message, text);
+            Assert.Contains("STack Trace            : trace1", text);
+        }
     }
 }
