@@ -76,7 +76,7 @@ namespace DevExpress.Xpf.Bars
         public DevExpress.Xpf.Bars.BarItemCollection Items { get; } = new DevExpress.Xpf.Bars.BarItemCollection();
         public object BarsSource { get; set; }
         public DevExpress.Xpf.Bars.BarCollection Bars { get; } = new DevExpress.Xpf.Bars.BarCollection();
-        public object CreateStandardLayout { get; set; }
+        public bool CreateStandardLayout { get; set; }
         public System.Windows.UIElement Child { get; set; }
     }
 

@@ -25,7 +25,7 @@ namespace DevExpress.Xpf.Charts
     {
         public string ValueDataMember { get; set; }
         public string ArgumentDataMember { get; set; }
-        public object LabelsVisibility { get; set; }
+        public bool LabelsVisibility { get; set; }
         public string LegendTextPattern { get; set; }
         public DevExpress.Xpf.Charts.ScaleType ArgumentScaleType { get; set; }
         public object Model { get; set; }
@@ -57,7 +57,7 @@ namespace DevExpress.Xpf.Charts
 
     public partial class BarSeries3D : DevExpress.Xpf.Charts.Series
     {
-        public object LabelsVisibility { get; set; }
+        public bool LabelsVisibility { get; set; }
         public string ArgumentDataMember { get; set; }
         public string ValueDataMember { get; set; }
         public string ToolTipPointPattern { get; set; }

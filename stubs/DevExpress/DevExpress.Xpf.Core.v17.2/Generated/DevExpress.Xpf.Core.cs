@@ -95,7 +95,7 @@ namespace DevExpress.Xpf.Core
     public partial class TabControlTabHidingEventArgs : System.Windows.RoutedEventArgs
     {
         public TabControlTabHidingEventArgs() { }
-        public TabControlTabHidingEventArgs(object item, int tabIndex) { }
+        public TabControlTabHidingEventArgs(int tabIndex, object item) { }
         public int TabIndex { get; set; }
         public bool Cancel { get; set; }
     }

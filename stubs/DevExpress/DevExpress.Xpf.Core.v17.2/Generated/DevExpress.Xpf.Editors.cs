@@ -191,9 +191,6 @@ namespace DevExpress.Xpf.Editors
     public partial class ProgressBarEdit : DevExpress.Xpf.Editors.RangeBaseEdit
     {
         public DevExpress.Xpf.Editors.BaseEditStyleSettings StyleSettings { get; set; }
-        public double Value { get; set; }
-        public double Maximum { get; set; }
-        public double Minimum { get; set; }
         public string DisplayFormatString { get; set; }
         public bool IsIndeterminate { get; set; }
     }
@@ -238,7 +235,6 @@ namespace DevExpress.Xpf.Editors
 
     public partial class CheckedComboBoxStyleSettings : DevExpress.Xpf.Editors.BaseEditStyleSettings
     {
-        public virtual System.Windows.Style GetItemContainerStyle(DevExpress.Xpf.Editors.LookUpEditBase editor) { return default(System.Windows.Style); }
     }
 
     public partial class PasswordBoxEdit : DevExpress.Xpf.Editors.TextEditBase
@@ -296,8 +292,6 @@ namespace DevExpress.Xpf.Editors
 
     public partial class TrackBarEdit : DevExpress.Xpf.Editors.RangeBaseEdit
     {
-        public double Maximum { get; set; }
-        public double Value { get; set; }
     }
 
     public enum ButtonKind { Repeat }
@@ -326,7 +320,6 @@ namespace DevExpress.Xpf.Editors
 
     public partial class ButtonClose : System.Windows.Controls.Button
     {
-        public object Click { get; set; }
     }
 
     public static partial class ValidationService
@@ -356,6 +349,9 @@ namespace DevExpress.Xpf.Editors
 
     public partial class RangeBaseEdit : DevExpress.Xpf.Editors.BaseEdit
     {
+        public double Value { get; set; }
+        public double Maximum { get; set; }
+        public double Minimum { get; set; }
     }
 
     public partial class ButtonInfoCollection : System.Collections.ObjectModel.ObservableCollection<DevExpress.Xpf.Editors.ButtonInfo>
@@ -425,7 +421,7 @@ namespace DevExpress.Xpf.Editors.Settings
     public partial class TextEditSettings : DevExpress.Xpf.Editors.Settings.BaseEditSettings
     {
         public string Mask { get; set; }
-        public object MaskType { get; set; }
+        public DevExpress.Xpf.Editors.MaskType MaskType { get; set; }
         public bool MaskUseAsDisplayFormat { get; set; }
         public string DisplayFormat { get; set; }
         public int MaxLength { get; set; }

@@ -49,7 +49,7 @@ namespace DevExpress.Xpf.LayoutControl
 
     public partial class Tile : System.Windows.Controls.ContentControl
     {
-        public object Click { get; set; }
+        public event System.EventHandler Click;
         public object Header { get; set; }
     }
 

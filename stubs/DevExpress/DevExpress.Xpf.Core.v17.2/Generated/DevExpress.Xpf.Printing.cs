@@ -25,9 +25,9 @@ namespace DevExpress.Xpf.Printing
         public object PageHeaderData { get; set; }
         public object ReportHeaderData { get; set; }
         public System.Drawing.Printing.PaperKind PaperKind { get; set; }
-        public object CustomPaperSize { get; set; }
+        public System.Drawing.Size CustomPaperSize { get; set; }
         public event System.ComponentModel.AsyncCompletedEventHandler PrintCompleted;
-        public object Landscape { get; set; }
+        public bool Landscape { get; set; }
     }
 
     public partial class ReportServicePreviewModel

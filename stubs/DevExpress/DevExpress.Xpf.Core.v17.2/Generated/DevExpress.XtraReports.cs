@@ -47,7 +47,6 @@ namespace DevExpress.XtraReports.UI
 
     public partial class XtraReport : System.ComponentModel.Component
     {
-        public virtual void Dispose(bool disposing) { }
     }
 
     public partial class Band : DevExpress.XtraReports.UI.XRControl

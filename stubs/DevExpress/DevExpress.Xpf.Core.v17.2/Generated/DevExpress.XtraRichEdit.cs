@@ -60,7 +60,7 @@ namespace DevExpress.XtraRichEdit.API.Native
     public partial class MailMergeOptions
     {
         public DevExpress.XtraRichEdit.API.Native.MergeMode MergeMode { get; set; }
-        public object HeaderFooterLinkToPrevious { get; set; }
+        public bool HeaderFooterLinkToPrevious { get; set; }
     }
 
     public enum MergeMode { JoinTables, NewSection }

@@ -261,3 +261,32 @@ namespace DevExpress.Xpf.Core
         public static IWorkspaceManager GetWorkspaceManager(DependencyObject target) { return null; }
     }
 }
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class TableView
+    {
+        public bool AllowDragDrop { get; set; }
+        public bool AllowHorizontalScrollingVirtualization { get; set; }
+        public bool EnableRowAnimation { get; set; }
+        public bool EnterMoveNextColumn { get; set; }
+        public bool ShowSearchPanelFindButton { get; set; }
+        public bool ShowValidationAttributeErrors { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class CheckedComboBoxStyleSettings
+    {
+        protected virtual Style GetItemContainerStyle(LookUpEditBase editor) { return null; }
+    }
+}
+
+namespace DevExpress.XtraReports.UI
+{
+    public partial class XtraReport
+    {
+        protected override void Dispose(bool disposing) { }
+    }
+}
