@@ -302,7 +302,7 @@ namespace AppControls
         /// <returns>The first child item that matches the submitted type parameter. 
         /// If not matching item can be found, 
         /// null is returned.</returns>
-        public static T FindChild<T>(DependencyObject parent, string childName)
+        public static T FindChild<T>(this DependencyObject parent, string childName)
            where T : DependencyObject
         {
             // Confirm parent is valid. 
