@@ -1044,6 +1044,29 @@ namespace AppControls
                 return returningValue;
         }
 
+        #region Keys sent by MyKeyBoardManager, BaseDXWindow and BaseChildWindow
+        // These callers name actions this ActionControl does not have under those names. An action
+        // it has goes to its Execute*Func; the others report the key as not handled (false). Written
+        // from the callers; the source holds no bodies for them.
+        internal bool ExecuteSave() { return ExecuteSaveFunc(); }
+        internal bool ExecuteInfo() { return ExecuteInfoFunc(); }
+        internal bool ExecuteActionOKCommand() { return ExecuteOkFunc(); }
+        internal bool ExecuteActionCANCELCommand() { return false; }
+        internal bool ExecuteBox() { return false; }
+        internal bool ExecuteCancel() { return false; }
+        internal bool ExecuteReport() { return false; }
+        internal bool ExecutePreview() { return false; }
+        internal bool ExecuteExit() { return false; }
+        internal bool ExecuteConfigureExcel() { return false; }
+        internal bool RunOpen() { return false; }
+        internal bool ExecuteMerge() { return false; }
+        internal bool ExecuteScan() { return false; }
+        internal bool ExecuteDeleteScan() { return false; }
+        internal bool ExecuteHelp() { return false; }
+        internal bool ExecuteShortcut() { return false; }
+        internal bool RunMessagingClient() { return false; }
+        #endregion
+
         internal bool ExecuteSaveFunc()
         {
             bool returningValue = false;

@@ -159,6 +159,10 @@ namespace AppControls
         ContentPresenter _ContentPresenter = null;
         internal LayoutControl _MainLayoutControl = null;
         /// <summary>
+        /// The screen's own layout, whose editors MyValidationPanel registers. Written from that caller.
+        /// </summary>
+        public FrameworkElement CurrBaseContainer { get { return _MainLayoutControl; } }
+        /// <summary>
         /// The getter reads _ContentPresenter directly, so it throws after DisposeBaseControl,
         /// which sets the presenter to null.
         /// </summary>

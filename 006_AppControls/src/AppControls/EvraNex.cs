@@ -1034,7 +1034,7 @@ namespace AppControls
             string HeaderTitle = string.Empty;
             if (ParentBaseControl != null)
             {
-                string _strTitle = ParentBaseControl.TitleLabel.GetTitle();
+                string _strTitle = ParentBaseControl.Title;
                 // The parent's TitleHint is changed in place here to remove " | ", so the change
                 // is visible after the export too.
                 if (ParentBaseControl.TitleHint.Contains(" | "))

@@ -13,6 +13,10 @@ namespace AppControls
     /// </summary>
     public class MyBackStage : BackstageViewControl
     {
+        /// <summary>
+        /// Tab contents that have had focus once; MyTabItem fills it. Written from that caller.
+        /// </summary>
+        public Dictionary<FrameworkElement, bool> GotFocusTabsList = new Dictionary<FrameworkElement, bool>();
         public MyTabItem PreviousTab = null;
         private BaseControl _CurrBaseControl;
         public BaseControl CurrBaseControl

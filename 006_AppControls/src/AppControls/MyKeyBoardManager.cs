@@ -209,7 +209,7 @@ namespace AppControls
 
                 if (TruncToInt(e.Key) == (int)ConsoleKey.UpArrow)
                 {
-                    CurrWindowNavigator.OpenFocus();
+                    CurrWindowNavigator.VisibleAndFocusAndMeasure();
                     result = true;
                 }
                 else if (CurrMenuSearchPanel != null && TruncToInt(e.Key) == (int)ConsoleKey.LeftArrow)

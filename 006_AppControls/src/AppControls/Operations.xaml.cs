@@ -1266,6 +1266,12 @@ namespace AppControls
 		/// <summary>
 		/// Executes "Link" button.
 		/// </summary>
+		/// <summary>
+		/// MyKeyBoardManager sends Alt+Q here; Operations has no exit action, so the key is reported as
+		/// not handled. Written from that caller.
+		/// </summary>
+		public bool ExecuteExit() { return false; }
+
 		public bool ExecuteLink()
 		{
 			bool Result = false;
