@@ -90,6 +90,7 @@ using System.Runtime.CompilerServices;
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.Grid.RowDoubleClickEventHandler))]
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.Grid.RowEventArgs))]
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.Grid.RowEventHandler))]
+[assembly: TypeForwardedTo(typeof(DevExpress.Xpf.Grid.RowHandle))]
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.Grid.SelectedItemChangedEventArgs))]
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.Grid.SelectedItemChangedEventHandler))]
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.Grid.SelectionState))]

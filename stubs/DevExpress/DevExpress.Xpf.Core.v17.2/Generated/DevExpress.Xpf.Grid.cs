@@ -73,7 +73,7 @@ namespace DevExpress.Xpf.Grid
         public static readonly System.Windows.DependencyProperty GroupSummarySourceProperty = null;
         public object GetRowByListIndex(int listIndex) { return default(object); }
         public static readonly System.Windows.DependencyProperty AutoGenerateColumnsProperty = null;
-        public object DataController { get; set; }
+        public DevExpress.Data.DataController DataController { get; set; }
         public static readonly System.Windows.DependencyProperty ViewProperty = null;
         public static readonly System.Windows.DependencyProperty CurrentColumnProperty = null;
         public static readonly System.Windows.DependencyProperty ItemsSourceProperty = null;
@@ -413,7 +413,7 @@ namespace DevExpress.Xpf.Grid
 
     public partial class GridControlColumnProviderBase
     {
-        public static object GetColumnProvider(params object[] args) { return default(object); }
+        public static DevExpress.Xpf.Grid.GridControlColumnProviderBase GetColumnProvider(System.Windows.DependencyObject element) { return default(DevExpress.Xpf.Grid.GridControlColumnProviderBase); }
     }
 
     public delegate void GridSelectionChangedEventHandler(object sender, DevExpress.Xpf.Grid.GridSelectionChangedEventArgs e);

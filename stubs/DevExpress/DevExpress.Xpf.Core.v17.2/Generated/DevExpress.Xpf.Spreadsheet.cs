@@ -7,7 +7,7 @@ namespace DevExpress.Xpf.Spreadsheet
     {
         public DevExpress.Spreadsheet.Worksheet ActiveWorksheet { get; set; }
         public bool LoadDocument(params object[] args) { return default(bool); }
-        public object Options { get; set; }
+        public DevExpress.Xpf.Spreadsheet.SpreadsheetControlOptions Options { get; set; }
         public bool CloseCellEditor(params object[] args) { return default(bool); }
     }
 

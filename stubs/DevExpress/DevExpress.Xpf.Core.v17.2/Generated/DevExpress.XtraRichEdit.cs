@@ -15,7 +15,7 @@ namespace DevExpress.XtraRichEdit
 
     public partial class CalculateDocumentVariableEventArgs : System.EventArgs
     {
-        public System.Collections.Generic.IList<object> Arguments { get; set; }
+        public DevExpress.XtraRichEdit.ArgumentCollection Arguments { get; set; }
         public object Value { get; set; }
         public string VariableName { get; set; }
         public bool Handled { get; set; }

@@ -90,7 +90,12 @@ namespace DevExpress.Xpf.Grid
     public partial class RowData
     {
         public object Row { get; set; }
-        public int RowHandle { get; set; }
+        public RowHandle RowHandle { get; set; }
+    }
+
+    public class RowHandle
+    {
+        public int Value { get; set; }
     }
 
     public partial class GridMenuInfo

@@ -290,3 +290,64 @@ namespace DevExpress.XtraReports.UI
         protected override void Dispose(bool disposing) { }
     }
 }
+
+namespace DevExpress.XtraRichEdit
+{
+    public class Argument
+    {
+        public object Value { get; set; }
+    }
+
+    public class ArgumentCollection : System.Collections.ObjectModel.Collection<Argument>
+    {
+    }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class GridControlColumnProviderBase
+    {
+        public bool AllowColumnsHighlighting { get; set; }
+    }
+}
+
+namespace DevExpress.Data
+{
+    public class DataController
+    {
+        public System.Collections.IList GetAllFilteredAndSortedRows() { return new System.Collections.ArrayList(); }
+    }
+}
+
+namespace DevExpress.Xpf.Spreadsheet
+{
+    public class SpreadsheetControlOptions
+    {
+        public System.Globalization.CultureInfo Culture { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Core.Native
+{
+    public static partial class LayoutHelper
+    {
+        public static FrameworkElement FindElementByType(FrameworkElement root, Type type) { return null; }
+    }
+}
+
+namespace DevExpress.Xpf.RichEdit
+{
+    public partial class RichEditControl
+    {
+        public T GetService<T>() { return default(T); }
+    }
+}
+
+namespace DevExpress.Xpf.Docking
+{
+    public partial class LayoutGroup : System.Collections.IEnumerable
+    {
+        public void Add(BaseLayoutItem item) { Items.Add(item); }
+        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return Items.GetEnumerator(); }
+    }
+}
