@@ -295,7 +295,7 @@ namespace DevExpress.XtraRichEdit
 {
     public class Argument
     {
-        public object Value { get; set; }
+        public string Value { get; set; }
     }
 
     public class ArgumentCollection : System.Collections.ObjectModel.Collection<Argument>
@@ -350,4 +350,9 @@ namespace DevExpress.Xpf.Docking
         public void Add(BaseLayoutItem item) { Items.Add(item); }
         System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return Items.GetEnumerator(); }
     }
+}
+
+namespace DevExpress.Spreadsheet
+{
+    public enum DocumentFormat { Xlsx }
 }
