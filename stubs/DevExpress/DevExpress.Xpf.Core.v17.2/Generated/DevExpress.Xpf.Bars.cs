@@ -33,6 +33,7 @@ namespace DevExpress.Xpf.Bars
     {
         public System.Windows.Input.ICommand Command { get; set; }
         public object Content { get; set; }
+        public System.Collections.ObjectModel.ObservableCollection<object> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 
     [System.Windows.Markup.ContentProperty("Items")]

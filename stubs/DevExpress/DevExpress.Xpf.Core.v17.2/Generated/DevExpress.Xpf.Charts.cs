@@ -155,6 +155,7 @@ namespace DevExpress.Xpf.Charts
     [System.Windows.Markup.ContentProperty("Series")]
     public partial class SimpleDiagram2D : DevExpress.Xpf.Charts.Diagram
     {
+        public System.Collections.ObjectModel.ObservableCollection<object> Series { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 
     public partial class AxisX2D : System.Windows.Controls.Control

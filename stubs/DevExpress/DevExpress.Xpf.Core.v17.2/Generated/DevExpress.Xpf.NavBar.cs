@@ -15,6 +15,7 @@ namespace DevExpress.Xpf.NavBar
     public partial class NavBarControl : System.Windows.Controls.Control
     {
         public object View { get; set; }
+        public System.Collections.ObjectModel.ObservableCollection<object> Groups { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 
     public partial class NavigationPaneView : System.Windows.FrameworkContentElement

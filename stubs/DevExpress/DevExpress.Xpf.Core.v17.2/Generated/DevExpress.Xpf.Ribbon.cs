@@ -8,6 +8,7 @@ namespace DevExpress.Xpf.Ribbon
     {
         public object Caption { get; set; }
         public bool IsVisible { get; set; }
+        public System.Collections.ObjectModel.ObservableCollection<object> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 
     public partial class BackstageTabItem : System.Windows.Controls.ContentControl
@@ -19,6 +20,7 @@ namespace DevExpress.Xpf.Ribbon
     [System.Windows.Markup.ContentProperty("Items")]
     public partial class BarButtonGroup : DevExpress.Xpf.Bars.BarItem
     {
+        public System.Collections.ObjectModel.ObservableCollection<object> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 
     [System.Windows.Markup.ContentProperty("Groups")]
