@@ -98,7 +98,6 @@ namespace DevExpress.Xpf.Grid
         public event DevExpress.Xpf.Grid.CellValueChangedEventHandler CellValueChanging;
         public bool AutoWidth { get; set; }
         public System.Windows.Controls.ScrollBarVisibility HorizontalScrollbarVisibility { get; set; }
-        public DevExpress.Xpf.Editors.Validation.BaseValidationError ValidationError { get; set; }
         public event DevExpress.Xpf.Grid.RowDoubleClickEventHandler RowDoubleClick;
         public DevExpress.Xpf.Bars.BarManagerActionCollection RowCellMenuCustomizations { get; } = new DevExpress.Xpf.Bars.BarManagerActionCollection();
         public event DevExpress.Xpf.Grid.FocusedRowChangedEventHandler FocusedRowChanged;
@@ -349,6 +348,7 @@ namespace DevExpress.Xpf.Grid
         public bool ShowGroupPanel { get; set; }
         public System.Collections.Generic.IList<DevExpress.Xpf.Grid.GridColumn> VisibleColumns { get; set; }
         public event DevExpress.Xpf.Grid.CellValueChangedEventHandler CellValueChanged;
+        public DevExpress.Xpf.Editors.Validation.BaseValidationError ValidationError { get; set; }
         public DevExpress.Xpf.Grid.GridControl Grid { get; set; }
         public void MoveLastRow() { }
         public void CloseEditor() { }

@@ -356,3 +356,14 @@ namespace DevExpress.Spreadsheet
 {
     public enum DocumentFormat { Xlsx }
 }
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class TableView
+    {
+        public BestFitMode BestFitMode { get; set; }
+        public DevExpress.Xpf.Core.ScrollAnimationMode ScrollAnimationMode { get; set; }
+        public UseLightweightTemplates UseLightweightTemplates { get; set; }
+        public ClipboardMode ClipboardMode { get; set; }
+    }
+}
