@@ -5,6 +5,7 @@ using System.Runtime.CompilerServices;
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.LayoutControl.DataLayoutControl))]
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.LayoutControl.FlowLayoutControl))]
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.LayoutControl.GroupBox))]
+[assembly: TypeForwardedTo(typeof(DevExpress.Xpf.LayoutControl.GroupSeparator))]
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.LayoutControl.LayoutControl))]
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.LayoutControl.LayoutControlItem))]
 [assembly: TypeForwardedTo(typeof(DevExpress.Xpf.LayoutControl.LayoutGroup))]

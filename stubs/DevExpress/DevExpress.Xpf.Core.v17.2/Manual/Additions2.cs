@@ -367,3 +367,26 @@ namespace DevExpress.Xpf.Grid
         public ClipboardMode ClipboardMode { get; set; }
     }
 }
+
+namespace DevExpress.Xpf.LayoutControl
+{
+    public class GroupSeparator : FrameworkElement
+    {
+    }
+}
+
+namespace DevExpress.Xpf.Bars
+{
+    public partial class BarCollection
+    {
+        public Bar this[string name] { get { return null; } }
+    }
+}
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class PopupBaseEdit
+    {
+        public double PopupMinHeight { get; set; }
+    }
+}
