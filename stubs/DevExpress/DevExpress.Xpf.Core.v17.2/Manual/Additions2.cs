@@ -295,7 +295,7 @@ namespace DevExpress.XtraRichEdit
 {
     public class Argument
     {
-        public object Value { get; set; }
+        public string Value { get; set; }
     }
 
     public class ArgumentCollection : System.Collections.ObjectModel.Collection<Argument>
@@ -349,5 +349,44 @@ namespace DevExpress.Xpf.Docking
     {
         public void Add(BaseLayoutItem item) { Items.Add(item); }
         System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return Items.GetEnumerator(); }
+    }
+}
+
+namespace DevExpress.Spreadsheet
+{
+    public enum DocumentFormat { Xlsx }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class TableView
+    {
+        public BestFitMode BestFitMode { get; set; }
+        public DevExpress.Xpf.Core.ScrollAnimationMode ScrollAnimationMode { get; set; }
+        public UseLightweightTemplates UseLightweightTemplates { get; set; }
+        public ClipboardMode ClipboardMode { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.LayoutControl
+{
+    public class GroupSeparator : FrameworkElement
+    {
+    }
+}
+
+namespace DevExpress.Xpf.Bars
+{
+    public partial class BarCollection
+    {
+        public Bar this[string name] { get { return null; } }
+    }
+}
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class PopupBaseEdit
+    {
+        public double PopupMinHeight { get; set; }
     }
 }
