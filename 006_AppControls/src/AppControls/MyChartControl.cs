@@ -321,6 +321,19 @@ namespace AppControls
                 this.LabelPosition = (PieLabelPosition)_ComboBoxLabel.SelectedItem;
         }
         /// <summary>
+        /// Applies the 3D model picked in the model list to the chart's series (the list holds
+        /// the predefined pie or bar models, see Create_Layout). Written from its subscriptions;
+        /// the source holds no body for it.
+        /// </summary>
+        void _ListBoxModel_SelectedIndexChanged(object sender, RoutedEventArgs e)
+        {
+            if (_ListBoxModel == null || _ListBoxModel.SelectedItem == null) return;
+            if (_PieSeries3D != null && _ListBoxModel.SelectedItem is Pie3DModel)
+                this._PieSeries3D.Model = (Pie3DModel)_ListBoxModel.SelectedItem;
+            else if (_BarSeries3D != null && _ListBoxModel.SelectedItem is Bar3DModel)
+                this._BarSeries3D.Model = (Bar3DModel)_ListBoxModel.SelectedItem;
+        }
+        /// <summary>
         /// Switches which field the pie sizes its slices by, and renames the title to "Total " plus
         /// the chosen display text.
         /// </summary>

@@ -34,6 +34,15 @@ namespace AppControls
         }
 
         /// <summary>
+        /// Fills the combo with the values of the enum TEnum, as TValue items. MyStyleSettings calls
+        /// it for its enum combos; the source held no body for it.
+        /// </summary>
+        public static void SetupComboBoxEnumItemSource<TEnum, TValue>(this ComboBoxEdit vComboBoxEdit)
+        {
+            vComboBoxEdit.ItemsSource = Enum.GetValues(typeof(TEnum)).Cast<TValue>().ToList();
+        }
+
+        /// <summary>
         /// Two-way by default, so edits made in the control are written back to the named property
         /// on vSource as well as shown from it.
         /// </summary>
