@@ -390,3 +390,11 @@ namespace DevExpress.Xpf.Editors
         public double PopupMinHeight { get; set; }
     }
 }
+
+namespace DevExpress.Xpf.Bars
+{
+    public partial class Bar
+    {
+        public bool ShowDragWidget { get; set; }
+    }
+}
