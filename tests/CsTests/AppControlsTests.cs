@@ -128,5 +128,17 @@ namespace CsTests
             Assert.Contains("Error Message          : " + message, text);
             Assert.Contains("STack Trace            : trace1", text);
         }
+            [Fact]
+        public void MyExtendedMethods_CsvPutsOneValuePerLine()
+        {
+            Assert.Equal("a" + Environment.NewLine + "b", new List<string> { "a", "b" }.CSV(x => x));
+        }
+
+        [Fact]
+        public void MyExtendedMethods_NullListGivesEmptyCollection()
+        {
+            List<int> list = null;
+            Assert.Empty(list.ToObservableCollection());
+        }
     }
 }
