@@ -28,7 +28,7 @@ namespace DevExpress.Xpf.Charts
         public bool LabelsVisibility { get; set; }
         public string LegendTextPattern { get; set; }
         public DevExpress.Xpf.Charts.ScaleType ArgumentScaleType { get; set; }
-        public object Model { get; set; }
+        public DevExpress.Xpf.Charts.Pie3DModel Model { get; set; }
         public DevExpress.Xpf.Charts.SeriesLabel Label { get; set; }
         public double HoleRadiusPercent { get; set; }
         public double DepthTransform { get; set; }
@@ -63,6 +63,7 @@ namespace DevExpress.Xpf.Charts
         public string ToolTipPointPattern { get; set; }
         public DevExpress.Xpf.Charts.SeriesLabel Label { get; set; }
         public DevExpress.Xpf.Charts.ScaleType ArgumentScaleType { get; set; }
+        public DevExpress.Xpf.Charts.Bar3DModel Model { get; set; }
     }
 
     public partial class ChartAnimationRecord
@@ -195,6 +196,10 @@ namespace DevExpress.Xpf.Charts
     }
 
     public partial class SeriesPoint
+    {
+    }
+
+    public partial class Bar3DModel
     {
     }
 }

@@ -30,12 +30,6 @@ namespace DevExpress.Xpf.LayoutControl
         public bool IsLocked { get; set; }
         public System.Windows.Thickness Padding { get; set; }
         public DevExpress.Xpf.LayoutControl.LayoutItemLabelsAlignment ItemLabelsAlignment { get; set; }
-    }
-
-    public partial class LayoutControl : DevExpress.Xpf.LayoutControl.LayoutGroup
-    {
-        public static readonly System.Windows.DependencyProperty AllowVerticalSizingProperty = null;
-        public System.Windows.Style ItemStyle { get; set; }
         public static readonly System.Windows.DependencyProperty HeaderProperty = null;
         public static readonly System.Windows.DependencyProperty PaddingProperty = null;
         public static readonly System.Windows.DependencyProperty ItemLabelsAlignmentProperty = null;
@@ -45,6 +39,12 @@ namespace DevExpress.Xpf.LayoutControl
         public static readonly System.Windows.DependencyProperty IsCollapsibleProperty = null;
         public static readonly System.Windows.DependencyProperty ItemSpaceProperty = null;
         public static readonly System.Windows.DependencyProperty OrientationProperty = null;
+    }
+
+    public partial class LayoutControl : DevExpress.Xpf.LayoutControl.LayoutGroup
+    {
+        public static readonly System.Windows.DependencyProperty AllowVerticalSizingProperty = null;
+        public System.Windows.Style ItemStyle { get; set; }
     }
 
     public partial class Tile : System.Windows.Controls.ContentControl
