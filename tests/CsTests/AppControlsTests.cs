@@ -118,5 +118,27 @@ namespace CsTests
             Assert.Null(item.Stream);
             Assert.False(stream.CanRead);
         }
+            [Fact]
+        public void LDErrorWriter_AppendsTitleMessageAndTraceToAllLogs()
+        {
+            string message = "ld " + Guid.NewGuid();
+            LDErrorWriter.WriteToErrorLog(message, "trace1", "title1");
+            string text = File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory + "ErrLogs\\ALLlogs.csv");
+            Assert.Contains("TITLE                  : title1", text);
+            Assert.Contains("Error Message          : " + message, text);
+            Assert.Contains("STack Trace            : trace1", text);
+        }
+            [Fact]
+        public void MyExtendedMethods_CsvPutsOneValuePerLine()
+        {
+            Assert.Equal("a" + Environment.NewLine + "b", new List<string> { "a", "b" }.CSV(x => x));
+        }
+
+        [Fact]
+        public void MyExtendedMethods_NullListGivesEmptyCollection()
+        {
+            List<int> list = null;
+            Assert.Empty(list.ToObservableCollection());
+        }
     }
 }

@@ -33,6 +33,7 @@ namespace DevExpress.Xpf.Bars
     {
         public System.Windows.Input.ICommand Command { get; set; }
         public object Content { get; set; }
+        public System.Collections.ObjectModel.ObservableCollection<object> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 
     [System.Windows.Markup.ContentProperty("Items")]
@@ -76,7 +77,7 @@ namespace DevExpress.Xpf.Bars
         public DevExpress.Xpf.Bars.BarItemCollection Items { get; } = new DevExpress.Xpf.Bars.BarItemCollection();
         public object BarsSource { get; set; }
         public DevExpress.Xpf.Bars.BarCollection Bars { get; } = new DevExpress.Xpf.Bars.BarCollection();
-        public object CreateStandardLayout { get; set; }
+        public bool CreateStandardLayout { get; set; }
         public System.Windows.UIElement Child { get; set; }
     }
 

@@ -25,10 +25,10 @@ namespace DevExpress.Xpf.Charts
     {
         public string ValueDataMember { get; set; }
         public string ArgumentDataMember { get; set; }
-        public object LabelsVisibility { get; set; }
+        public bool LabelsVisibility { get; set; }
         public string LegendTextPattern { get; set; }
         public DevExpress.Xpf.Charts.ScaleType ArgumentScaleType { get; set; }
-        public object Model { get; set; }
+        public DevExpress.Xpf.Charts.Pie3DModel Model { get; set; }
         public DevExpress.Xpf.Charts.SeriesLabel Label { get; set; }
         public double HoleRadiusPercent { get; set; }
         public double DepthTransform { get; set; }
@@ -57,12 +57,13 @@ namespace DevExpress.Xpf.Charts
 
     public partial class BarSeries3D : DevExpress.Xpf.Charts.Series
     {
-        public object LabelsVisibility { get; set; }
+        public bool LabelsVisibility { get; set; }
         public string ArgumentDataMember { get; set; }
         public string ValueDataMember { get; set; }
         public string ToolTipPointPattern { get; set; }
         public DevExpress.Xpf.Charts.SeriesLabel Label { get; set; }
         public DevExpress.Xpf.Charts.ScaleType ArgumentScaleType { get; set; }
+        public DevExpress.Xpf.Charts.Bar3DModel Model { get; set; }
     }
 
     public partial class ChartAnimationRecord
@@ -88,7 +89,7 @@ namespace DevExpress.Xpf.Charts
     public partial class Diagram3DAnimation
     {
         public System.Collections.ObjectModel.ObservableCollection<object> Actions { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
-        public System.Windows.Media.Media3D.Quaternion InitialRotation { get; set; }
+        public DevExpress.Xpf.Charts.AnimationRotation InitialRotation { get; set; }
         public double InitialZoomPercent { get; set; }
     }
 
@@ -114,7 +115,7 @@ namespace DevExpress.Xpf.Charts
 
     public partial class Diagram3DRotationAction
     {
-        public System.Windows.Media.Media3D.Quaternion Rotation { get; set; }
+        public DevExpress.Xpf.Charts.AnimationRotation Rotation { get; set; }
     }
 
     public partial class Bar3DModelsProvider
@@ -155,6 +156,7 @@ namespace DevExpress.Xpf.Charts
     [System.Windows.Markup.ContentProperty("Series")]
     public partial class SimpleDiagram2D : DevExpress.Xpf.Charts.Diagram
     {
+        public System.Collections.ObjectModel.ObservableCollection<object> Series { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 
     public partial class AxisX2D : System.Windows.Controls.Control
@@ -197,7 +199,7 @@ namespace DevExpress.Xpf.Charts
     {
     }
 
-    public partial class SeriesSeriesPointsAction
+    public partial class Bar3DModel
     {
     }
 }

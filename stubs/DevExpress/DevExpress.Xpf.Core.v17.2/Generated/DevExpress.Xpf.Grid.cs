@@ -73,7 +73,7 @@ namespace DevExpress.Xpf.Grid
         public static readonly System.Windows.DependencyProperty GroupSummarySourceProperty = null;
         public object GetRowByListIndex(int listIndex) { return default(object); }
         public static readonly System.Windows.DependencyProperty AutoGenerateColumnsProperty = null;
-        public object DataController { get; set; }
+        public DevExpress.Data.DataController DataController { get; set; }
         public static readonly System.Windows.DependencyProperty ViewProperty = null;
         public static readonly System.Windows.DependencyProperty CurrentColumnProperty = null;
         public static readonly System.Windows.DependencyProperty ItemsSourceProperty = null;
@@ -98,7 +98,6 @@ namespace DevExpress.Xpf.Grid
         public event DevExpress.Xpf.Grid.CellValueChangedEventHandler CellValueChanging;
         public bool AutoWidth { get; set; }
         public System.Windows.Controls.ScrollBarVisibility HorizontalScrollbarVisibility { get; set; }
-        public DevExpress.Xpf.Editors.Validation.BaseValidationError ValidationError { get; set; }
         public event DevExpress.Xpf.Grid.RowDoubleClickEventHandler RowDoubleClick;
         public DevExpress.Xpf.Bars.BarManagerActionCollection RowCellMenuCustomizations { get; } = new DevExpress.Xpf.Bars.BarManagerActionCollection();
         public event DevExpress.Xpf.Grid.FocusedRowChangedEventHandler FocusedRowChanged;
@@ -248,7 +247,7 @@ namespace DevExpress.Xpf.Grid
         public object OldRow { get; set; }
     }
 
-    public partial class ColumnBase : DevExpress.Xpf.Grid.BaseColumn
+    public partial class ColumnBase : DevExpress.Xpf.Grid.BaseColumn, DevExpress.Data.IDataColumnInfo
     {
         public System.Windows.Controls.ControlTemplate DisplayTemplate { get; set; }
         public System.Collections.ObjectModel.ObservableCollection<object> TotalSummaries { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
@@ -349,6 +348,7 @@ namespace DevExpress.Xpf.Grid
         public bool ShowGroupPanel { get; set; }
         public System.Collections.Generic.IList<DevExpress.Xpf.Grid.GridColumn> VisibleColumns { get; set; }
         public event DevExpress.Xpf.Grid.CellValueChangedEventHandler CellValueChanged;
+        public DevExpress.Xpf.Editors.Validation.BaseValidationError ValidationError { get; set; }
         public DevExpress.Xpf.Grid.GridControl Grid { get; set; }
         public void MoveLastRow() { }
         public void CloseEditor() { }
@@ -413,7 +413,7 @@ namespace DevExpress.Xpf.Grid
 
     public partial class GridControlColumnProviderBase
     {
-        public static object GetColumnProvider(params object[] args) { return default(object); }
+        public static DevExpress.Xpf.Grid.GridControlColumnProviderBase GetColumnProvider(System.Windows.DependencyObject element) { return default(DevExpress.Xpf.Grid.GridControlColumnProviderBase); }
     }
 
     public delegate void GridSelectionChangedEventHandler(object sender, DevExpress.Xpf.Grid.GridSelectionChangedEventArgs e);

@@ -8,18 +8,19 @@ namespace DevExpress.Xpf.Ribbon
     {
         public object Caption { get; set; }
         public bool IsVisible { get; set; }
+        public System.Collections.ObjectModel.ObservableCollection<object> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 
     public partial class BackstageTabItem : System.Windows.Controls.ContentControl
     {
         public object ControlPane { get; set; }
         public object Content { get; set; }
-        public virtual void OnIsSelectedChanged(bool oldValue) { }
     }
 
     [System.Windows.Markup.ContentProperty("Items")]
     public partial class BarButtonGroup : DevExpress.Xpf.Bars.BarItem
     {
+        public System.Collections.ObjectModel.ObservableCollection<object> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 
     [System.Windows.Markup.ContentProperty("Groups")]
@@ -56,7 +57,6 @@ namespace DevExpress.Xpf.Ribbon
     public partial class BackstageViewControl : System.Windows.Controls.Control
     {
         public void Close() { }
-        public virtual void OnSelectedTabChanged(DevExpress.Xpf.Ribbon.BackstageTabItem oldValue) { }
         public System.Collections.ObjectModel.ObservableCollection<object> Items { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
     }
 

@@ -15,7 +15,7 @@ namespace DevExpress.XtraRichEdit
 
     public partial class CalculateDocumentVariableEventArgs : System.EventArgs
     {
-        public System.Collections.Generic.IList<object> Arguments { get; set; }
+        public DevExpress.XtraRichEdit.ArgumentCollection Arguments { get; set; }
         public object Value { get; set; }
         public string VariableName { get; set; }
         public bool Handled { get; set; }
@@ -60,7 +60,7 @@ namespace DevExpress.XtraRichEdit.API.Native
     public partial class MailMergeOptions
     {
         public DevExpress.XtraRichEdit.API.Native.MergeMode MergeMode { get; set; }
-        public object HeaderFooterLinkToPrevious { get; set; }
+        public bool HeaderFooterLinkToPrevious { get; set; }
     }
 
     public enum MergeMode { JoinTables, NewSection }

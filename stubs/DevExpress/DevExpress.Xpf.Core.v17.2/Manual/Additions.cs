@@ -90,7 +90,12 @@ namespace DevExpress.Xpf.Grid
     public partial class RowData
     {
         public object Row { get; set; }
-        public int RowHandle { get; set; }
+        public RowHandle RowHandle { get; set; }
+    }
+
+    public class RowHandle
+    {
+        public int Value { get; set; }
     }
 
     public partial class GridMenuInfo
@@ -193,7 +198,7 @@ namespace DevExpress.Xpf.Editors.ExpressionEditor
         public ExpressionEditorControl(DevExpress.Data.IDataColumnInfo column) { }
     }
 
-    public abstract class ExpressionEditorCreatedEventArgsBase : RoutedEventArgs
+    public abstract partial class ExpressionEditorCreatedEventArgsBase : RoutedEventArgs
     {
         protected ExpressionEditorCreatedEventArgsBase(RoutedEvent id, DevExpress.Data.IDataColumnInfo column, DevExpress.Data.Controls.ExpressionEditor.ExpressionEditorContext context) : base(id) { Column = column; }
         public DevExpress.Data.IDataColumnInfo Column { get; }

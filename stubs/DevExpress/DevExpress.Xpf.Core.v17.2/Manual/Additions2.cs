@@ -118,3 +118,283 @@ namespace DevExpress.DocumentServices.ServiceModel.Client
         public ReportServiceClient(IAsyncReportService channel) { }
     }
 }
+
+namespace DevExpress.Xpf.Ribbon
+{
+    public partial class BackstageTabItem
+    {
+        protected virtual void OnIsSelectedChanged(bool oldValue) { }
+    }
+
+    public partial class BackstageViewControl
+    {
+        protected virtual void OnSelectedTabChanged(BackstageTabItem oldValue) { }
+    }
+}
+
+namespace DevExpress.Xpf.Bars
+{
+    [System.Windows.Markup.ContentProperty("Gallery")]
+    public class GalleryControl : Control
+    {
+        public Gallery Gallery { get; set; }
+    }
+
+    public partial class Gallery
+    {
+        public event GalleryItemEventHandler ItemClick;
+        public int ColCount { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class TableView
+    {
+        public bool AllowColumnsHighlighting { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public enum SelectionState { None }
+
+    public enum BestFitArea { All }
+
+    public partial class TableView
+    {
+        public bool AllowCascadeUpdate { get; set; }
+        public bool AllowConditionalFormattingMenu { get; set; }
+        public bool AllowConditionalFormattingManager { get; set; }
+        public BestFitArea BestFitArea { get; set; }
+        public int BestFitMaxRowCount { get; set; }
+        public bool IsColumnChooserVisible { get; set; }
+        public bool ShowCriteriaInAutoFilterRow { get; set; }
+        public Style RowStyle { get; set; }
+        public void ShowColumnChooser() { }
+        public object GetFocusedRowCellValue(object column) { return null; }
+        protected void RaiseValidateRow(GridRowValidationEventArgs e) { }
+    }
+}
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class TextEdit
+    {
+        public ScrollBarVisibility VerticalScrollBarVisibility { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Editors.ExpressionEditor
+{
+    public partial class ExpressionEditorCreatedEventArgsBase
+    {
+        public ExpressionEditorMode ExpressionEditorMode { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Editors.ExpressionEditor.Native
+{
+    public static class ExpressionEditorHelper
+    {
+        public static void ShowExpressionEditor(ExpressionEditorCreatedEventArgsBase args, ExpressionEditorDialogClosedDelegate onClosed, FrameworkElement owner) { }
+    }
+}
+
+namespace DevExpress.Xpf.Ribbon
+{
+    public partial class BackstageViewControl
+    {
+        public event RibbonPropertyChangedEventHandler SelectedTabChanged;
+    }
+}
+
+namespace DevExpress.Xpf.Charts
+{
+    public enum HorizontalPosition { Right }
+
+    public enum VerticalPosition { Bottom }
+
+    public enum PrintSizeMode { ProportionalZoom }
+
+    public enum AnimationRotationOrder { YZX }
+
+    public class AnimationRotation
+    {
+        public double AngleX { get; set; }
+        public double AngleY { get; set; }
+        public AnimationRotationOrder Order { get; set; }
+    }
+
+    public partial class Legend
+    {
+        public HorizontalPosition HorizontalPosition { get; set; }
+        public VerticalPosition VerticalPosition { get; set; }
+        public Orientation Orientation { get; set; }
+    }
+
+    public partial class SeriesPoint : DependencyObject
+    {
+    }
+}
+
+namespace DevExpress.Xpf.Printing
+{
+    public enum ZoomFitMode { PageWidth }
+
+    public class ZoomFitModeItem
+    {
+        public ZoomFitModeItem(ZoomFitMode fitMode) { FitMode = fitMode; }
+        public ZoomFitMode FitMode { get; }
+    }
+
+    public partial class ReportServicePreviewModel
+    {
+        public object ZoomMode { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Core
+{
+    public static class WorkspaceManager
+    {
+        public static IWorkspaceManager GetWorkspaceManager(DependencyObject target) { return null; }
+    }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class TableView
+    {
+        public bool AllowDragDrop { get; set; }
+        public bool AllowHorizontalScrollingVirtualization { get; set; }
+        public bool EnableRowAnimation { get; set; }
+        public bool EnterMoveNextColumn { get; set; }
+        public bool ShowSearchPanelFindButton { get; set; }
+        public bool ShowValidationAttributeErrors { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class CheckedComboBoxStyleSettings
+    {
+        protected virtual Style GetItemContainerStyle(LookUpEditBase editor) { return null; }
+    }
+}
+
+namespace DevExpress.XtraReports.UI
+{
+    public partial class XtraReport
+    {
+        protected override void Dispose(bool disposing) { }
+    }
+}
+
+namespace DevExpress.XtraRichEdit
+{
+    public class Argument
+    {
+        public string Value { get; set; }
+    }
+
+    public class ArgumentCollection : System.Collections.ObjectModel.Collection<Argument>
+    {
+    }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class GridControlColumnProviderBase
+    {
+        public bool AllowColumnsHighlighting { get; set; }
+    }
+}
+
+namespace DevExpress.Data
+{
+    public class DataController
+    {
+        public System.Collections.IList GetAllFilteredAndSortedRows() { return new System.Collections.ArrayList(); }
+    }
+}
+
+namespace DevExpress.Xpf.Spreadsheet
+{
+    public class SpreadsheetControlOptions
+    {
+        public System.Globalization.CultureInfo Culture { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Core.Native
+{
+    public static partial class LayoutHelper
+    {
+        public static FrameworkElement FindElementByType(FrameworkElement root, Type type) { return null; }
+    }
+}
+
+namespace DevExpress.Xpf.RichEdit
+{
+    public partial class RichEditControl
+    {
+        public T GetService<T>() { return default(T); }
+    }
+}
+
+namespace DevExpress.Xpf.Docking
+{
+    public partial class LayoutGroup : System.Collections.IEnumerable
+    {
+        public void Add(BaseLayoutItem item) { Items.Add(item); }
+        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return Items.GetEnumerator(); }
+    }
+}
+
+namespace DevExpress.Spreadsheet
+{
+    public enum DocumentFormat { Xlsx }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class TableView
+    {
+        public BestFitMode BestFitMode { get; set; }
+        public DevExpress.Xpf.Core.ScrollAnimationMode ScrollAnimationMode { get; set; }
+        public UseLightweightTemplates UseLightweightTemplates { get; set; }
+        public ClipboardMode ClipboardMode { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.LayoutControl
+{
+    public class GroupSeparator : FrameworkElement
+    {
+    }
+}
+
+namespace DevExpress.Xpf.Bars
+{
+    public partial class BarCollection
+    {
+        public Bar this[string name] { get { return null; } }
+    }
+}
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class PopupBaseEdit
+    {
+        public double PopupMinHeight { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Bars
+{
+    public partial class Bar
+    {
+        public bool ShowDragWidget { get; set; }
+    }
+}
