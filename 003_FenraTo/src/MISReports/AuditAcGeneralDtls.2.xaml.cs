@@ -1,6 +1,6 @@
 using AppControls;
 using System;
-using LD.Model;
+using Model;
 using LD;
 using System.Linq;
 

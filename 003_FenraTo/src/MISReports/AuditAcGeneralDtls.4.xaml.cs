@@ -1,11 +1,9 @@
 using AppControls;
-using LDAddon.Helper;
-using LDAddon.Model;
+using Model;
 using FenraTo.AddonProxy;
 using System;
 using System.Windows;
 using System.Windows.Controls;
-using LDMain.Resources.Translations;
 
 namespace FenraTo.MISReports
 {

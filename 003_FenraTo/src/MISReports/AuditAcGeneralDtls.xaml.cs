@@ -4,14 +4,9 @@ using System.Windows.Media;
 using System.ServiceModel;
 using System.Windows.Threading;
 using System.Windows.Controls;
-using LD.Actions;
 using Model;
-using LD.WCF.Proxy;
 using AppControls;
 using TalteTra;
-using LD.DataAccess;
-using LDAddon.bll;
-using endpointconfig = LD.WCF.Proxy.Mapper_622322236F4D2A2516F3A80B359C38347615A2604352E7B8;
 
 namespace FenraTo.MISReports
 {

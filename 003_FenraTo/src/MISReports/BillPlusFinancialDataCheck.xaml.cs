@@ -10,7 +10,6 @@ using FenraTo.LDErrorWriter;
 using DevExpress.Xpf.Grid;
 using System.Windows.Controls;
 using System.ComponentModel;
-using SolvoRa.Report.Report.MISReports;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.LayoutControl;

@@ -9,7 +9,6 @@ using System.Windows.Input;
 using System.Windows.Markup;
 using System.Xml.Linq;
 using TalteTra;
-using SolvoRa.Report;
 using AppControls;
 using Microsoft.CSharp.RuntimeBinder;
 using Model;

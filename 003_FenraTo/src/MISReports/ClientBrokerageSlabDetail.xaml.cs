@@ -7,7 +7,6 @@ using System.Windows.Controls;
 using System.Windows.Input;
 using FenraTo.MISReportProxy;
 using Model;
-using FenraTo.Web.Reports;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.AddonProxy;

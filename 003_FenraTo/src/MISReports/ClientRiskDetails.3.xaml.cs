@@ -1,7 +1,5 @@
 using AppControls;
-using FenraTo.Classes;
 using Model;
-using ProtoBuf;
 using System;
 using System.Collections.Generic;
 using System.Linq;

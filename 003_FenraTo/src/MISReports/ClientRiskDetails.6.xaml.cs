@@ -17,7 +17,6 @@ using DevExpress.Xpf.Printing;
 using DevExpress.XtraReports.UI;
 using DevExpress.Xpf.Editors;
 using FenraTo.Master;
-using FenraTo.Helpers;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Grid;

@@ -4,8 +4,6 @@ using System.Windows.Controls;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Printing;
 using AppControls;
-using Model.MISReports;
-using LDMain.LDMessageControl;
 using System.Linq;
 using DevExpress.Xpf.Grid;
 using FenraTo.LDErrorWriter;
@@ -17,11 +15,7 @@ using System.IO.IsolatedStorage;
 using DevExpress.Xpf.Bars;
 using FenraTo.MasterProxy;
 using DevExpress.Xpf.Editors;
-using LDMain.InformationProxy;
 using Model;
-using AppControls.SortCriteria;
-using AppControls.Client;
-using Model.Rule;
 
 namespace FenraTo.MISReports
 {

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using AppControls;
-using Helper;
 using TalteTra;
 using Model;
 using FenraTo.MISReportProxy;

@@ -8,7 +8,6 @@ namespace FenraTo.MISReports
     using DevExpress.Xpf.Editors;
     using DevExpress.Xpf.Editors.Settings;
     using DevExpress.Xpf.Grid;
-    using LD.Helper;
     using FenraTo.MISReportProxy;
     using Model;
     using System;

@@ -7,24 +7,18 @@ using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
 using DevExpress.Printing;
-using LD.Model;
-using LD.Screen;
 using TalteTra;
-using LDMain.Web.Reports;
 using DevExpress.Xpf.Printing;
 using System.ServiceModel.Channels;
 using System.Reflection;
-using LDMain.IntraDayAdaptor;
 using FenraTo.ReportDataProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.AddonProxy;
 using System.Globalization;
-using Model.Properties;
 using DevExpress.Xpf.Grid;
 using System.Windows.Input;
 using FenraTo.MasterProxy;
 using System.ComponentModel;
-using Model.Properties;
 using System.Windows.Threading;
 
 namespace FenraTo.MISReports

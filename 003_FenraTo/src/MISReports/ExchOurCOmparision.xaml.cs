@@ -7,7 +7,6 @@ using FenraTo.MISReportProxy;
 using AppControls;
 using System.ComponentModel;
 using TalteTra;
-using LDMain.DataExchanger;
 
 
 namespace FenraTo.MISReports

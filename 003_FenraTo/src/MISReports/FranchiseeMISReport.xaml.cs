@@ -13,7 +13,6 @@ using System.Collections.ObjectModel;
 using System.Xml.Linq;
 using System.ComponentModel;
 using DevExpress.Office.Utils;
-using LDAddon.bll;
 using FenraTo.ServiceReference1;
 using TalteTra;
 using Model;

@@ -14,7 +14,6 @@ using System.Linq;
 using System.Windows.Media.Animation;
 using DevExpress.Xpf.Editors;
 using DevExpress.Data;
-using LDAddon.bll;
 using DevExpress.Xpf.Grid;
 
 namespace FenraTo.MISReports

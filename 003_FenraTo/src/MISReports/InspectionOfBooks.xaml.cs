@@ -9,7 +9,6 @@ using Model;
 using DevExpress.Xpf.Grid;
 using TalteTra;
 using DevExpress.Xpf.Ribbon;
-using LD.Reporting;
 using System.ServiceModel;
 using DevExpress.Xpf.Layout.Core;
 using FenraTo.AddonProxy;

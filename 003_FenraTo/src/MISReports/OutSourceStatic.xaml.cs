@@ -15,7 +15,6 @@ using System.ComponentModel;
 using System.Globalization;
 
 using FenraTo.AddonProxy;
-using LDMain.BSEProxy;
 using Microsoft.Win32;
 using TalteTra;
 

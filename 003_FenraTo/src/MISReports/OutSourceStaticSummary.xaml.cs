@@ -25,7 +25,6 @@ using DevExpress.Xpf.Core.Serialization;
 using DevExpress.Xpf.CodeView;
 using DevExpress.Xpf.Editors;
 
-using LDAddon.bll;
 
 
 namespace FenraTo.MISReports

@@ -3,7 +3,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo.AddonProxy;
 using FenraTo.MISReportProxy;
 using Model;

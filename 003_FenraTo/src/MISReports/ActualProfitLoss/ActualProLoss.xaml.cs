@@ -19,7 +19,6 @@ using AppControls;
 using Model;
 
 using FenraTo;
-using LDMain.Web.Reports;
 using FenraTo.MISReportProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.AddonProxy;

@@ -1,5 +1,4 @@
 using AppControls;
-using AppResources;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using Model;

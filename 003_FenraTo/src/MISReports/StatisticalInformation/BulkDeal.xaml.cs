@@ -25,7 +25,6 @@ using AppControls;
 using FenraTo.ReportDataProxy;
 using DevExpress.XtraReports;
 using TalteTra;
-using LDMain.Helpers;
 using DevExpress.XtraReports.UI;
 
 #endregion

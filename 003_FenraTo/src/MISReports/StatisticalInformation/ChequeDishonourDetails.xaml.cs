@@ -14,8 +14,6 @@ using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.PdfViewer;
 using DevExpress.XtraReports.UI;
-using LDAddon.bll;
-using SolvoRa.Report.Report.MISReports;
 using FenraTo.AddonProxy;
 using FenraTo.DayToDayProxy;
 using FenraTo.Import;
@@ -28,7 +26,6 @@ using TalteTra;
 using FenraTo.QueryDataProxy;
 using AppControls;
 using FenraTo.ReportDataProxy;
-using Model.Common;
 
 using DevExpress.Xpf.Core;
 using DevExpress.Office.Utilities;

@@ -1,5 +1,5 @@
 using AppControls;
-using LD.Model;
+using Model;
 using System.Windows;
 using System.Windows.Controls;
 using System.Collections.Generic;

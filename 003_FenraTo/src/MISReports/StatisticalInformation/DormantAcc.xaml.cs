@@ -23,7 +23,6 @@ using Microsoft.Win32;
 using Model;
 using FenraTo.LDErrorWriter;
 using DevExpress.Printing;
-using LDMain.Web.Reports;
 
 namespace FenraTo.MISReports.StatisticalInformation
 {

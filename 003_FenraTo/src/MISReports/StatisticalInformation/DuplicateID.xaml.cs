@@ -6,8 +6,6 @@ using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MISReportProxy;
 using FenraTo.ReportDataProxy;
-using FenraTo.UtilityReportProxy;
-using FenraTo.Web.Reports;
 using Model;
 using System;
 using System.Collections.Generic;

@@ -8,12 +8,10 @@ using System.Windows.Controls;
 
 using AppControls;
 using DevExpress.Xpf.Core;
-using AldeRia.Help;
 
 using Model;
 using DevExpress.Xpf.Editors;
 using System.Globalization;
-using FenraTo.Helpers;
 using System.Windows.Markup;
 using DevExpress.Xpf.Grid;
 #endregion NameSpaces

@@ -9,7 +9,6 @@ using System.Windows.Shapes;
 using AppControls;
 using DevExpress.Xpf.Grid;
 using System.Globalization;
-using FenraTo.LDValidation;
 using Model;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;

@@ -13,7 +13,7 @@ using DevExpress.Xpf.Grid;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraRichEdit;
 using DevExpress.XtraRichEdit.API.Native;
-using LD.Model;
+using Model;
 using FenraTo.MISReportProxy;
 using DevExpress.XtraReports.UI;
 using Serialization;
@@ -25,7 +25,6 @@ using DevExpress.XtraRichEdit.Export;
 using ServerSerialization;
 using System.ComponentModel;
 using System.IO.Compression;
-using ICSharpCode.SharpZipLib.Zip;
 using System.Windows.Media.Animation;
 using System.Windows.Interop;
 using DevExpress.Xpf.Ribbon;
@@ -1994,7 +1993,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                             chart.DataSource = chartSource;
                         }
                     }
-                    if (oLog.Status == LD.Model.EmailSendingStatus.Completed)
+                    if (oLog.Status == Model.EmailSendingStatus.Completed)
                     {
                         ServiceFactorySEBI.SendMailMergeStatusReceived -= this.proxy_SendMailMergeStatusReceived;
                     }

@@ -12,10 +12,8 @@ using FenraTo.ReportDataProxy;
 using DevExpress.XtraReports.UI;
 using System.IO;
 using DevExpress.Xpf.Grid;
-using LDMain.Web;
 using System.Windows.Controls;
 using Xceed.Wpf.Toolkit;
-using LDMain.DataProcess;
 
 namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
 {

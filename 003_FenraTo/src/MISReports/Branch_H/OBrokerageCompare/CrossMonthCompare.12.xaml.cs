@@ -7,17 +7,10 @@ using DevExpress.DocumentView;
 using DevExpress.DocumentServices.ServiceModel.Client;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using LD.Model;
-using SolvoRa.Report.Report.CrossMonthComparision;
-using SolvoRa.Report.Report.MonthCompare;
-using SolvoRa.SaveGridLayout;
-using LDMain.LDCommonAddon.ChurnRate;
-using SolvoRa.Report.Report.Client;
+using Model;
 using DevExpress.Xpf.Printing;
 using FenraTo.ReportDataProxy;
 using DevExpress.Xpf.Editors;
-using LDMain.Web;
-using LDMain.Restapi;
 using DevExpress.Xpf.Grid.TreeList;
 #endregion
 

@@ -7,7 +7,6 @@ using System.Collections.Generic;
 using System.ServiceModel;
 using System.Windows;
 using System.Windows.Controls;
-using Utility;
 
 #endregion System
 
@@ -22,8 +21,6 @@ using DevExpress.Xpf.Printing;
 
 #region LDAddon
 
-using LDAddon.bll;
-using LDAddon.Report;
 
 #endregion LDAddon
 
@@ -31,7 +28,6 @@ using AppControls;
 using TalteTra;
 using FenraTo.AddonProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.SODataProxy;
 using FenraTo.MISReports;
 
 #endregion Namespaces

@@ -10,15 +10,12 @@ using DevExpress.Xpf.Editors;
 using AppControls;
 using DevExpress.Xpf.Controls;
 using DevExpress.Data.Filtering;
-using LDAddon.bll;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Docking.Base;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Bars;
-using LD.Model;
+using Model;
 using FenraTo;
-using LD.Helper;
-using LD.WCF;
 
 
 namespace FenraTo.MISReports.Branch_H.OBrokerageCompare

@@ -8,12 +8,10 @@ using DevExpress.Xpf.Editors;
 	using System.Windows.Media.Animation;
 	using System.ServiceModel;
 	using System.ServiceModel.Description;
-	using Log4Ldap;
 	using System.Collections;
 	using System.Resources;
 	using FenraTo.MISReports;
 using Model;
-using BLL;
     using DevExpress.Data;
 	#endregion
 

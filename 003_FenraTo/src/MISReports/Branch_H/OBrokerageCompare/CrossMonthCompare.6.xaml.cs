@@ -10,7 +10,6 @@ using DevExpress.Xpf.Printing;
 using TalteTra;
 using Model;
 using FenraTo.AddonProxy;
-using AldeRia.bll;
 using System.Windows.Input;
 using System.Windows;
 using System.Windows.Controls;

@@ -4,13 +4,10 @@ using System.Linq;
 using System.Windows;
 using AppControls;
 using Model;
-using FenraTo.AddonService;
-using SolvoRa.Report;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraReports.UI;
 using Microsoft.Win32;
 using System.Collections;
-using TalteTra.Utility;
 using System.Windows.Controls;
 using FenraTo.AddonProxy;
 

@@ -15,10 +15,8 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Charts;
 using DevExpress.Xpf.Editors;
 using DevExpress.XtraReports.UI;
-using Model.MiscReports;
 using DevExpress.XtraReports.Parameters;
 
-using LD.Model;
 using Microsoft.Win32;
 using DevExpress.Xpf.Editors.Helpers;
 

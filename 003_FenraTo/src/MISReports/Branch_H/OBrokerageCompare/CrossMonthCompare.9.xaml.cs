@@ -14,15 +14,11 @@ using DevExpress.Xpf.Editors;
 
 
 using AppControls;
-using AldeRia.bll;
 using DevExpress.Xpf;
 using FenraTo;
 using FenraTo.ReportDataProxy;
 using System.Windows.Controls.Primitives;
-using SolvoRa.Report;
 using DevExpress.DocumentServices.ServiceModel.Client;
-using FenraTo.Web;
-using FenraTo.Web.Reports;
 
 #endregion
 

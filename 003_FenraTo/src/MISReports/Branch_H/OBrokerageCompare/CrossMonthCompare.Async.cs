@@ -6,24 +6,16 @@ using System.Windows.Controls;
 using FenraTo.MISReportProxy;
 
 using AppControls;
-using LDMain.ViewModel;
-using FenraTo.MISReports.Client;
-using FenraTo.MISReports.Abroad_Payment;
-using FenraTo.MISReports.Abroad_Receipts;
 using Model;
 using DevExpress.Xpf.Printing;
-using FenraTo.MISReports.Common;
-using FenraTo.MISReports.Branch;
-using FenraTo.MISReports.Basic;
+using FenraTo.Common;
 using DevExpress.Xpf.Grid;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraPrintingLinks;
 using System.Globalization;
-using LDAdmin.ViewModels;
 using DevExpress.Xpf.Charts;
 using DevExpress.XtraCharts;
 using DevExpress.Xpf.Editors;
-using FenraTo.MISReports.Share;
 using DevExpress.Xpf.Ribbon;
 
 namespace FenraTo.MISReports.Branch_H.OBrokerageCompare

@@ -5,8 +5,6 @@ using AppControls;
 using DevExpress.Xpf.Grid;
 using TalteTra;
 using Microsoft.Win32;
-using MessageBox = AppControls.MessageBox;
-using DetailDescriptor = AppControls.DetailDescriptor;
 using System.Windows.Controls;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.LayoutControl;

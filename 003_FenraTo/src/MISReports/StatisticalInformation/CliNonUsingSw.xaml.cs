@@ -1,6 +1,5 @@
 using AppControls;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo.AddonProxy;
 using FenraTo.MISReportProxy;
 using System;

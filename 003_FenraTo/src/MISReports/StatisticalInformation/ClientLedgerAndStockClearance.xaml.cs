@@ -16,13 +16,9 @@ using System.Reflection;
 using System.Windows.Interactivity;
 using System.ComponentModel;
 using System.Globalization;
-using LDAddon;
 using AppControls;
 using TalteTra;
-using LD.LDException;
-using MIS2010;
-using LD.FinanceMaterial.Voucher;
-using SolvoRa.BackOfficeReports.Addon.Import;
+using FenraTo.Import;
 using System.Windows.Controls.Primitives;
 using Microsoft.Win32;
 namespace FenraTo.MISReports.StatisticalInformation
