@@ -25,7 +25,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
     /// Interaction logic for CrossMonthCompare.xaml
     /// </summary>
     /// 
-    public partial class CrossMonthCompare : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+    public partial class CrossMonthCompare : BaseControl, IBaseControl
     {
         /// <summary>
         /// Validates the filter inputs, maps OptionType to a service mode and layout, and starts

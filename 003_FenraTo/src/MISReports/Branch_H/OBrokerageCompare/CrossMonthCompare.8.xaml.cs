@@ -22,7 +22,7 @@ using DevExpress.Xpf.Editors.Helpers;
 
 namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
 {
-    public partial class CrossMonthCompare : BaseControl, IStyleConnector
+    public partial class CrossMonthCompare : BaseControl
     {
 
         /// <summary>

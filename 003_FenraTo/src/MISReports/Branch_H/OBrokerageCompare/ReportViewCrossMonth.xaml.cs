@@ -6,7 +6,7 @@ using Model;
 
 namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
 {
-    public partial class CrossMonthCompare : BaseControl, System.Windows.Markup.IComponentConnector, System.Windows.Markup.IStyleConnector
+    public partial class CrossMonthCompare : BaseControl
     {
         private List<Booktype> _BookType;
         private List<GetRegionMaster> _Regioncode;

@@ -16,7 +16,7 @@ using DevExpress.Xpf.Editors;
 
 namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
 {
-    public partial class CrossMonthCompare : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+    public partial class CrossMonthCompare : BaseControl, IBaseControl
     {
         /// <summary>
         /// Builds the result grid layout for the current OptionType and, for ClientBrok1274, the
