@@ -10,7 +10,6 @@ using DevExpress.Xpf.Editors;
 using AppControls;
 using DevExpress.Xpf.Editors.Settings;
 using FenraTo.MISReportProxy;
-using Model = global::Model;
 using FenraTo.ReportDataProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.UtilityServiceProxy;
