@@ -1,20 +1,10 @@
 using AppControls;
-using LD.Model;
-using LD.Model.AddonModels;
-using LD.Model.CommonModels;
-using LDAddon.bll.Utils;
-using SolvoRa.Report;
+using Model;
 using FenraTo.AddonProxy;
-using LDMain.CommonHelpers;
-using LDMain.Lookup;
-using LDMain.LookupModels;
 using FenraTo.MISReportProxy;
 using FenraTo.MISReports;
 using FenraTo.MISReports.Branch_H.OBrokerageCompare;
-using FenraTo.MISReports.CommonModels;
-using FenraTo.MISReports.Utils;
 using FenraTo.ReportDataProxy;
-using LDMain.Reports;
 using Microsoft.CSharp.RuntimeBinder;
 using System;
 using System.Dynamic;
@@ -35,7 +25,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
     /// Interaction logic for CrossMonthCompare.xaml
     /// </summary>
     /// 
-    public partial class CrossMonthCompare : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+    public partial class CrossMonthCompare : BaseControl, IBaseControl
     {
         /// <summary>
         /// Validates the filter inputs, maps OptionType to a service mode and layout, and starts
