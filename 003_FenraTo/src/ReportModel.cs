@@ -3,7 +3,6 @@
 using System;
 using System.Windows;
 using System.Windows.Controls;
-using LD.Model.Report;
 using DevExpress.Data;
 using DevExpress.Data.Filtering;
 using DevExpress.Mvvm;
@@ -15,7 +14,6 @@ using System.ComponentModel;
 using DevExpress.Xpf.Reporting;
 using DevExpress.Xpf.Printing;
 using DevExpress.DocumentServices.ServiceModel.DataContracts;
-using Library.MV;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Docking;
