@@ -19,7 +19,6 @@ using DevExpress.Xpf.Editors.Helpers;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.PdfViewer;
 using DevExpress.Xpf.Controls;
-using LD.protobuf;
 using ServerSerialization;
 
 namespace FenraTo.SystemSupport

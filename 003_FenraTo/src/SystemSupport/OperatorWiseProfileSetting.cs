@@ -1,7 +1,6 @@
 using System;
 
 using System.Linq;
-using FenraTo.DataValidation;
 using System.Reflection;
 using AppControls;
 using System.Windows.Threading;

@@ -4,7 +4,6 @@ using TalteTra;
 using FenraTo;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;
-using FenraTo.SettingsHelper;
 using FenraTo.SystemSupportProxy;
 using Microsoft.Win32;
 using Model;

@@ -11,17 +11,12 @@ using AppControls;
 using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Dialogs;
-using LD.LDEmail;
 using FenraTo.MainReportProxy;
-using FenraTo.MarginProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.SystemSupportProxy;
 using FenraTo.LDErrorWriter;
 using Model;
 using DevExpress.Xpf.Printing;
-using TalteTra.UploadDownloadHelper;
-using LD.Report.Factories;
-using LD.Report.Interfaces;
 
 namespace FenraTo.SystemSupport
 {

@@ -13,8 +13,6 @@ using System.Globalization;
 using System.Security.Cryptography;
 using Model;
 using FenraTo.ReportProgressDuplexProxy;
-using FenraTo.GlobalIntializeReport;
-using FenraTo.ReportProgressServiceProxy;
 using FenraTo.QueryDataProxy;
 namespace FenraTo.SystemSupport
 {

@@ -1,12 +1,8 @@
 using AppControls;
-using LD.Model.DevxModel;
-using LD.Model;
-using LDMain.ClientMasterRef;
 using FenraTo.CustomControl;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.ReportProgressDuplexProxy;
-using LDMain.ReportProgressProxy;
 using Model;
 using System;
 using System.Collections.Generic;

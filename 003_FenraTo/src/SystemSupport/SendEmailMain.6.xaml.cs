@@ -1,7 +1,6 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo.AddonProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.MasterProxy;

@@ -1,11 +1,8 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
-using LD.Entity;
 using TalteTra;
-using LD.Model;
-using LDMain.Client_Reports;
+using Model;
 using FenraTo.ReportProgressDuplexProxy;
-using ServiceFactory;
 using System;
 using System.Collections.Generic;
 using System.Linq;

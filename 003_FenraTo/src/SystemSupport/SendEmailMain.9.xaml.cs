@@ -15,13 +15,11 @@ using DevExpress.Xpf.Docking;
 using AppControls;
 
 
-using FenraTo.SystemSupport.Printreport.Model;
 using System.ServiceModel;
 using FenraTo.MasterProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportProgressDuplexProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.DataProxy;
 using FenraTo.SystemSupportProxy;
 
 #endregion

@@ -19,12 +19,8 @@ namespace FenraTo.SystemSupport
     using DevExpress.Xpf.Printing;
     using System.Text;
     using System.Data.SqlClient;
-    using SolvoRa.Reports.Main;
-    using Helpers;
     using DevExpress.XtraPrinting;
    
-    using LDAddon.bll;
-    using LDAddon.ReadWrite;
 
     /// <summary>
     /// Send reports to clients by e-mail or FTP

@@ -1,12 +1,5 @@
 using AppControls;
 using DevExpress.Xpf.Grid;
-using LD.Library;
-using LDAddon.bll;
-using LDAddon.objmodel;
-using SolvoRa.COMPONENTS.REPORT;
-using SolvoRa.Report;
-using SolvoRa.SmartboxSupport;
-using SolvoRa.SMSTransactions;
 using Model;
 using System;
 using System.Collections.Generic;

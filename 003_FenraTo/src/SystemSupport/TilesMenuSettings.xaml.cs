@@ -16,8 +16,6 @@ using DevExpress.Xpf.Controls;
 using Model;
 using System.Reflection.Emit;
 using FenraTo.SystemSupportProxy;
-using LDCommon.Enums;
-using LDMain.SpLocalization;
 
 namespace FenraTo.SystemSupport
 {

@@ -21,7 +21,6 @@ using Xceed.Wpf.Toolkit.PropertyGrid;
 using AppControls;
 using Model;
 using FenraTo;
-using FenraTo.UICommon;
 using FenraTo.SystemSupportProxy;
 
 using FenraTo.LDErrorWriter;

@@ -3,7 +3,6 @@ using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Editors;
 using TalteTra;
 using FenraTo.AddonProxy;
-using SolvoRa.Common;
 using FenraTo.Common;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;

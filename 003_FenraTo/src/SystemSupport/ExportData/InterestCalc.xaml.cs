@@ -12,16 +12,13 @@ using FenraTo.SystemSupportProxy;
 using FenraTo.MISReportProxy;
 using Model;
 using AppControls;
-using LD2.ReportHelper;
 using System.Collections.ObjectModel;
 using System.IO;
 
 using System.Data;
 using System.Dynamic;
 using Microsoft.Win32;
-using LD2.ErrorHandling;
 using System.Windows.Interop;
-using LD2.Layouts;
 using DevExpress.Xpf.Docking;
 using FenraTo.Import;
 using System.Diagnostics;

@@ -16,12 +16,10 @@ using DevExpress.Xpf.Bars;
 using DevExpress.Export;
 using DevExpress.Data;
 using DevExpress.Xpf.Core;
-using LDAddon.modules.Further;
 using DevExpress.Xpf.Editors.Helpers;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Editors.Validation.Native;
 using DevExpress.Xpf.Charts;
-using NSEClientMaster.SystemSupport;
 using AppControls;
 
 namespace FenraTo.SystemSupport.ExportData

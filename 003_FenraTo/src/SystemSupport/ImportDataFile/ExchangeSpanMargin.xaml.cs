@@ -2,7 +2,6 @@
 using AppControls;
 using DevExpress.XtraReports.UI;
 using DevExpress.Xpf.Grid;
-using LD.XAMLHelper;
 using TalteTra;
 using FenraTo;
 using Model;
@@ -17,7 +16,6 @@ using System.Windows;
 using System.Windows.Controls;
 using DevExpress.XtraPrinting;
 using System.Windows.Input;
-using AddonMain;
 using DevExpress.Xpf.Core;
 
 using ImportProxy = FenraTo.ImportProxy;

@@ -230,7 +230,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 // A failure turns the loading flag off and writes the error to the log. No message
                 // is shown to the user.
                 IsLoading = false;
-                EvnoNia.EvnoNia.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -436,7 +436,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             catch (Exception exp)
             {
                 IsLoading = false;
-                EvnoNia.EvnoNia.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

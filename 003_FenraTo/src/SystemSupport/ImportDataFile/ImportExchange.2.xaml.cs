@@ -20,7 +20,6 @@ using FenraTo.SystemSupportProxy;
 using Model;
 using DevExpress.Xpf.LayoutControl;
 using FenraTo.MISReportProxy;
-using FenraTo.MISReportSelectionProxy;
 using DevExpress.Xpf.RichEdit;
 using FenraTo.SystemSupport.TransactionUpload;
 namespace FenraTo.SystemSupport.ImportDataFile

@@ -1,6 +1,5 @@
 using AppControls;
 using DevExpress.Xpf.Grid;
-using LDAddon.bll;
 using FenraTo;
 using FenraTo.AddonProxy;
 using FenraTo.QueryDataProxy;

@@ -15,13 +15,11 @@ using System.Windows.Resources;
 using AppControls;
 using DevExpress.Xpf.Grid;
 using ServerSerialization;
-using ZipFolder;
 using FenraTo.LDErrorWriter;
 using Model;
 using System.Collections;
 using FenraTo.SystemSupportProxy;
 using DevExpress.Printing;
-using FenraTo.ReportServiceProxy;
 using System.Diagnostics;
 using Microsoft.Win32;
 using System.IO;
@@ -30,7 +28,6 @@ using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Editors;
 using DevExpress.Utils;
-using ControlValidationRule;
 using System.ServiceModel;
 #endregion
 

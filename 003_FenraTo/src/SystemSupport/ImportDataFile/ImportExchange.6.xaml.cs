@@ -12,12 +12,8 @@ using FenraTo.SystemSupportProxy;
 using System.Data;
 using DevExpress.Printing;
 using FenraTo;
-using LDMain.TaskHandling;
-using LDMain.TaskProcessing;
-using WELVAVEX.ControlProperties;
 using FenraTo.MasterProxy;
 using FenraTo.SystemSupport.TransactionUpload;
-using ProxyGenericGridClient;
 
 namespace FenraTo.SystemSupport.ImportDataFile
 {

@@ -1,7 +1,6 @@
 using AppControls;
 using DevExpress.Utils;
 using DevExpress.Xpf.Grid;
-using SolvoRa.Report;
 using System;
 using System.Collections.Generic;
 using System.Dynamic;

@@ -10,7 +10,6 @@ using DevExpress.Xpf.Grid.LookUp;
 using TalteTra;
 using FenraTo.DayToDayProxy;
 using FenraTo.MasterProxy;
-using FenraTo.SystemSupport.SearchDialog;
 using Model;
 
 namespace FenraTo.SystemSupport.ImportDataFile

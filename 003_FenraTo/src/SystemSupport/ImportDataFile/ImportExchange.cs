@@ -16,10 +16,7 @@ using DevExpress.XtraPrinting.Native;
 using FenraTo;
 using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;
-using LDMain.LoadValues;
 using FenraTo.SystemSupportProxy;
-using LDMain.View;
-using Microsoft.SqlSamples.ImportExcel;
 using Model;
 using System.IO;
 

@@ -4,22 +4,18 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using FenraTo.AddonProxy;
-using LDMain.BaseWindow;
 using FenraTo.MasterProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.SystemSupportProxy;
 using System;
 using System.ServiceModel;
 using System.Windows;
-using AppControls.DataGridColumn;
 using DevExpress.XtraReports.Parameters;
 using DevExpress.Xpf.LayoutControl;
-using LDMain.BrokerageUploadProxy;
 using Microsoft.Win32;
 using System.Windows.Controls;
 using FenraTo.ImportProxy;
 using FenraTo.SystemSupport.TransactionUpload;
-using LDAddon.Bll;
 #endregion
 
 namespace FenraTo.SystemSupport.ImportDataFile

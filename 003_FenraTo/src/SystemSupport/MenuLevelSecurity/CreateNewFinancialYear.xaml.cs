@@ -1,5 +1,4 @@
 using AppControls;
-using LDAddon.Framework;
 using FenraTo;
 using FenraTo.AddonProxy;
 using FenraTo.SystemSupportProxy;

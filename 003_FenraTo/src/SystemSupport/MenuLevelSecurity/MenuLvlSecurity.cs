@@ -9,7 +9,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Ribbon;
-using LDAddon.bll;
 using Model;
 using System.Windows.Input;
 using MasterProxy = FenraTo.MasterProxy;

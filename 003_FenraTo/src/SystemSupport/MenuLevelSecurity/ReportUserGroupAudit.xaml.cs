@@ -12,7 +12,6 @@ using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Core;
 using System.Data;
 using ICSharpCode.SharpZipLib.Zip;
-using LDMain.Web.Reports.SystemSuppport;
 using Model;
 
 

@@ -11,7 +11,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraReports.UI;
 using System.Windows.Threading;
-using FenraTo.MasterEnquiryProxy;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.LayoutControl;
@@ -20,7 +19,6 @@ using System.Windows;
 using System.Collections;
 using System.Windows.Input;
 using DevExpress.Xpf.Docking;
-using FenraTo.ClientImplementation;
 using FenraTo.SystemSupportProxy;
 using AppControls;
 

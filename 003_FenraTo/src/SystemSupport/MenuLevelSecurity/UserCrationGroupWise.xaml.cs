@@ -9,7 +9,7 @@ using System.Windows.Media.Animation;
 using AppControls;
 using TalteTra;
 using System.Text.RegularExpressions;
-using FenraTo.EvnoNia;
+using FenraTo.LDErrorWriter;
 using System.Reflection;
 using DevExpress.Xpf.Editors;
 using DevExpress.Utils;
@@ -691,7 +691,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
 
             }
@@ -722,7 +722,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             {
                 IsLoading = false;
                 btnUser.CancelTransaction();
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
 
             }

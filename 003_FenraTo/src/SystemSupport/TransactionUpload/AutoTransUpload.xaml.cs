@@ -28,7 +28,6 @@ using FenraTo.SystemSupport;
 using FenraTo.SystemSupportProxy;
 using System.Windows.Input;
 using FenraTo.AddonProxy;
-using LD.Helper;
 using FenraTo.DayToDayProxy;
 using System.Windows.Threading;
 #endregion Using

@@ -4,7 +4,6 @@ using System.Linq;
 using System.Windows;
 using System.Windows.Input;
 using AppControls;
-using FenraTo.ApplicationTable;
 using FenraTo.LDErrorWriter;
 using FenraTo.QueryDataProxy;
 using DevExpress.Xpf.Grid;

@@ -12,7 +12,6 @@ using DevExpress.Xpf.Printing;
 
 using DevExpress.XtraReports.UI;
 using TalteTra;
-using SolvoRa.Report;
 using Model;
 
 namespace FenraTo.SystemSupport.YearEndFiles
