@@ -20,22 +20,6 @@ namespace FenraTo.SystemSupport
     /// </summary>
     public partial class SendEmailMain : BaseControl, IBaseControl
     {
-        SystemSupportServiceClient _proxysystem;
-        AddonServiceClient mOptionHistory;
-        MasterServiceClient _proxymaster;
-        List<Model.ListContainer> mContainer;
-        string OptionType;
-        MainReportsServiceClient _proxymain;
-        string checkStatus;
-
-        ComboBoxSource fillsegment;
-        List<Productdesc> listproduct;
-        modSendEmail param { get; set; }
-
-        List<Model.ReportDetailsEmailSend> listreports { get; set; }
-        List<SendEmailClientDetails> listClients { get; set; }
-
-        List<SendReadStatus> SendStatus { get; set; }
 
         /// <summary>
         /// refresh click
