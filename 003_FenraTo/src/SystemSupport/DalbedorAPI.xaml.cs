@@ -25,7 +25,7 @@ namespace FenraTo.SystemSupport
         List<tbllds> lstShortcutInfo = null;
 
         //Download variables
-        FenraTo.SystemSupport.DownloadEngine DownloadEngine = null;
+        FenraTo.DownloadEngine DownloadEngine = null;
         SaveFileDialog fileDialog = null;
         string FileName = string.Empty;
         string Option = string.Empty;

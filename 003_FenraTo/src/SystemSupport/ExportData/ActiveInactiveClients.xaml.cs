@@ -17,7 +17,7 @@ namespace FenraTo.SystemSupport.ExportData
     public partial class ActiveInactiveClients : BaseControl, AppControls.IBaseControl
     {
         SystemSupportServiceClient mClient = null;
-        FenraTo.SystemSupport.DownloadEngine DownloadEngine = null;
+        FenraTo.DownloadEngine DownloadEngine = null;
         /// <summary>
         /// Created at field initialisation so ShortCutBind can add to it. It is set to null once
         /// the grid is filled.
