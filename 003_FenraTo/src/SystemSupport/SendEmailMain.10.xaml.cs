@@ -376,7 +376,7 @@ namespace FenraTo.SystemSupport
             loMainWebSrv.getSettlementmasterCompleted += loMainWebSrv_getSettlementmasterCompleted;
             loMainWebSrv.getSettlementmasterAsync(9, "", "", 0, param.dttransdate);
         }
-        void loMainWebSrv_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        void loMainWebSrv_getSettlementmasterCompleted(object sender, MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
             try
             {

@@ -363,7 +363,7 @@ namespace FenraTo.SystemSupport
             }
         }
 
-        private void _loReportProgressServiceClient_getWindowRptdemattransCompleted(object sender, getWindowRptdemattransCompletedEventArgs e)
+        private void _loReportProgressServiceClient_getWindowRptdemattransCompleted(object sender, ReportProgressDuplexProxy.getWindowRptdemattransCompletedEventArgs e)
         {
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error, "", null))
@@ -422,7 +422,7 @@ namespace FenraTo.SystemSupport
             _ReportDataProxy.getDosInitialmarginAsync(tcInitialMarginParam, "INTIMAR", 1, 4, "", null);
         }
 
-        private void _ReportDataProxy_getDosInitialmarginCompleted(object sender, getDosInitialmarginCompletedEventArgs e)
+        private void _ReportDataProxy_getDosInitialmarginCompleted(object sender, ReportDataProxy.getDosInitialmarginCompletedEventArgs e)
         {
             IsLoading = false;
             // The handler unsubscribes at once because _ReportDataProxy may be replaced on the

@@ -729,7 +729,7 @@ namespace FenraTo.SystemSupport.ExportData
             }
         }
 
-        void _MainReportProxy_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        void _MainReportProxy_getSettlementmasterCompleted(object sender, MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
             _MainReportProxy.getSettlementmasterCompleted -= _MainReportProxy_getSettlementmasterCompleted;
             IsLoading = false;
@@ -938,7 +938,7 @@ namespace FenraTo.SystemSupport.ExportData
             if (_MainReportProxy != null)
             {
                 _MainReportProxy.Abort();
-                _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
+                _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
                 _MainReportProxy = null;
             }
 

@@ -228,7 +228,7 @@ namespace FenraTo.SystemSupport.ExportData
         {
             IsLoading = true;
             loMainWebSrv = ServiceFactory.CreateMainReportsClient();
-            loMainWebSrv.getSettlementmasterCompleted += new EventHandler<getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
+            loMainWebSrv.getSettlementmasterCompleted += new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
             loMainWebSrv.getSettlementmasterAsync(9, "", "", 0, Convert.ToDateTime(param.Trasdt), null);
         }
 
@@ -248,11 +248,11 @@ namespace FenraTo.SystemSupport.ExportData
         }
 
         #endregion
-        private void loMainWebSrv_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        private void loMainWebSrv_getSettlementmasterCompleted(object sender, MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
             try
             {
-                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
+                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
                 IsLoading = false;
 
                 if (DeCompressor.ErrorHandle(e.Error, "Transaction Date problem", dttrasdate) && DeCompressor.Execute(e.Result, out lstStlemntMstr, true))
@@ -373,7 +373,7 @@ namespace FenraTo.SystemSupport.ExportData
 
             if (loMainWebSrv != null)
             {
-                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
+                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
                 loMainWebSrv.Abort();
                 loMainWebSrv = null;
             }

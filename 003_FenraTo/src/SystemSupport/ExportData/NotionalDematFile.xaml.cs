@@ -580,17 +580,17 @@ namespace FenraTo.SystemSupport.ExportData
         {
             IsLoading = true;
             loMainWebSrv = ServiceFactory.CreateMainReportsClient();
-            loMainWebSrv.getSettlementmasterCompleted += new EventHandler<getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
+            loMainWebSrv.getSettlementmasterCompleted += new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
             // The settlement master is requested for the transaction date. The other arguments are
             // fixed values for this call.
             loMainWebSrv.getSettlementmasterAsync(9, "", "", 0, Convert.ToDateTime(param.Trasdt));
         }
-        void loMainWebSrv_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        void loMainWebSrv_getSettlementmasterCompleted(object sender, MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
             try
             {
                 // Detached first, so each search's reply is handled only once.
-                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
+                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
                 IsLoading = false;
                 if (DeCompressor.ErrorHandle(e.Error, "Transaction Date problem", dttrasdate) && DeCompressor.Execute<List<getSettlementMaster>>(e.Result, out lstStlemntMstr))
                 {
@@ -701,7 +701,7 @@ namespace FenraTo.SystemSupport.ExportData
             if (loMainWebSrv != null)
             {
                 loMainWebSrv.Abort();
-                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
+                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
                 loMainWebSrv = null;
             }
             if (mOptionHis != null)

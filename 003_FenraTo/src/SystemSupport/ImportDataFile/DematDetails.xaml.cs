@@ -437,7 +437,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 else
                     lcCondition = "and Fibsacct like '" + lcChoice + "%' and (Ldfibs.code like 'In%' or Ldfibs.code like 'Br%') ";
 
-                _SystemSupportProxy.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(_SystemSupportProxy_getClientlisttableCompleted);
+                _SystemSupportProxy.getClientlisttableCompleted += new EventHandler<SystemSupportProxy.getClientlisttableCompletedEventArgs>(_SystemSupportProxy_getClientlisttableCompleted);
                 _SystemSupportProxy.getClientlisttableAsync(lcCondition);
                 mSearchBox.GridControl.ShowLoadingPanel = true;
             }
@@ -448,10 +448,10 @@ namespace FenraTo.SystemSupport.ImportDataFile
         /// </summary>
         /// <param name="sender"></param>
         /// <param name="e"></param>
-        private void _SystemSupportProxy_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        private void _SystemSupportProxy_getClientlisttableCompleted(object sender, SystemSupportProxy.getClientlisttableCompletedEventArgs e)
         {
             mSearchBox.GridControl.ShowLoadingPanel = false;
-            _SystemSupportProxy.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(_SystemSupportProxy_getClientlisttableCompleted);
+            _SystemSupportProxy.getClientlisttableCompleted -= new EventHandler<SystemSupportProxy.getClientlisttableCompletedEventArgs>(_SystemSupportProxy_getClientlisttableCompleted);
             List<GetClientMaster> lst;
 
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<GetClientMaster>>(e.Result, out lst))
@@ -1511,7 +1511,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 _SystemSupportProxy.PayoutuploadCompleted -= new EventHandler<PayoutuploadCompletedEventArgs>(_SystemSupportProxy_PayoutuploadCompleted);
                 _SystemSupportProxy.getSettlementmasterCompleted -= new EventHandler<FenraTo.SystemSupportProxy.getSettlementmasterCompletedEventArgs>(_SystemSupportProxy_getSettlementmasterCompleted);
                 _SystemSupportProxy.getClientmasterdetailsCompleted -= new EventHandler<getClientmasterdetailsCompletedEventArgs>(_SystemSupportProxy_getClientmasterdetailsCompleted);
-                _SystemSupportProxy.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(_SystemSupportProxy_getClientlisttableCompleted);
+                _SystemSupportProxy.getClientlisttableCompleted -= new EventHandler<SystemSupportProxy.getClientlisttableCompletedEventArgs>(_SystemSupportProxy_getClientlisttableCompleted);
                 _SystemSupportProxy.SavePayoutuploadCompleted -= new EventHandler<SavePayoutuploadCompletedEventArgs>(_SystemSupportProxy_SavePayoutuploadCompleted);
                 _SystemSupportProxy.PayoutuploadCompleted -= new EventHandler<PayoutuploadCompletedEventArgs>(_SystemSupportProxy_PayoutuploadCompleted);
                 _SystemSupportProxy.DirectPayoutuploadCompleted -= new EventHandler<DirectPayoutuploadCompletedEventArgs>(_SystemSupportProxy_DirectPayoutuploadCompleted);

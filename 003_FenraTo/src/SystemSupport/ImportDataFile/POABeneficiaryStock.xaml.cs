@@ -146,7 +146,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                     Param.HoldDate = System.DateTime.Today;
                     EnableColumn("brAddonUtili1400");
                     _proxyday = ServiceFactory.CreateDayToDayClient();
-                    _proxyday.GetFirmMasterCompleted += new EventHandler<GetFirmMasterCompletedEventArgs>(_proxyday_GetFirmMasterCompleted);
+                    _proxyday.GetFirmMasterCompleted += new EventHandler<DayToDayProxy.GetFirmMasterCompletedEventArgs>(_proxyday_GetFirmMasterCompleted);
                     _proxyday.GetFirmMasterAsync(null);
                     break;
             }
@@ -224,7 +224,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             if (mAddonProxy == null)
                 mAddonProxy = ServiceFactory.CreateAddonServiceClient();
 
-            mAddonProxy.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
+            mAddonProxy.GetRolesDetailsCompleted += new EventHandler<AddonProxy.GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
 
             // Each option maps to a fixed role key; an unknown option sends an empty key.
             mAddonProxy.GetRolesDetailsAsync(lcOptionName == "brImpindfile2325" ? "IMPORTPOABENEFICIARYSTOCKS" : lcOptionName == "braddonpart21950" ? "PERSONALPOA" : lcOptionName == "brAddonUtili1400" ? "POASTOCK" : "");
@@ -515,7 +515,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                     ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
 
                     _ReportDataProxy = ServiceFactory.CreateMyReportsClient();
-                    _ReportDataProxy.FiletoClszipCompleted += new EventHandler<FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
+                    _ReportDataProxy.FiletoClszipCompleted += new EventHandler<ReportDataProxy.FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
                     _ReportDataProxy.FiletoClszipAsync(lreportStatus[0].FileName);
                 }
                 else if (!string.IsNullOrWhiteSpace(lreportStatus[0].ErrorDescription))
@@ -528,7 +528,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             }
         }
 
-        private void _ReportDataProxy_FiletoClszipCompleted(object sender, FiletoClszipCompletedEventArgs e)
+        private void _ReportDataProxy_FiletoClszipCompleted(object sender, ReportDataProxy.FiletoClszipCompletedEventArgs e)
         {
             myFlipper.StopTimer();
             List<ListContainer> lst = null;
@@ -770,7 +770,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 }
                 base.IsLoading = true;
                 _loWebServer = ServiceFactory.CreateMainReportsClient();
-                _loWebServer.getSettlementmasterCompleted += new EventHandler<getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
+                _loWebServer.getSettlementmasterCompleted += new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
                 _loWebServer.getSettlementmasterAsync(tnAnglSelectionExch, "", "", 0, dtTrans);
             }
         }
@@ -780,9 +780,9 @@ namespace FenraTo.SystemSupport.ImportDataFile
             Param.SelectedBseEXchItem = leExchBookType.SelectedItem as getSettlementMaster;
         }
 
-        private void mAddonProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        private void mAddonProxy_GetRolesDetailsCompleted(object sender, AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            mAddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
+            mAddonProxy.GetRolesDetailsCompleted -= new EventHandler<AddonProxy.GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
 
             if (e.Error != null)
                 MessageHelper.Show(e.Error);
@@ -936,9 +936,9 @@ namespace FenraTo.SystemSupport.ImportDataFile
             }
         }
 
-        private void _loWebServer_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs Se)
+        private void _loWebServer_getSettlementmasterCompleted(object sender, MainReportProxy.getSettlementmasterCompletedEventArgs Se)
         {
-            _loWebServer.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
+            _loWebServer.getSettlementmasterCompleted -= new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
             try
             {
                 base.IsLoading = false;
@@ -970,9 +970,9 @@ namespace FenraTo.SystemSupport.ImportDataFile
             }
         }
 
-        private void _proxyday_GetFirmMasterCompleted(object sender, GetFirmMasterCompletedEventArgs e)
+        private void _proxyday_GetFirmMasterCompleted(object sender, DayToDayProxy.GetFirmMasterCompletedEventArgs e)
         {
-            _proxyday.GetFirmMasterCompleted -= new EventHandler<GetFirmMasterCompletedEventArgs>(_proxyday_GetFirmMasterCompleted);
+            _proxyday.GetFirmMasterCompleted -= new EventHandler<DayToDayProxy.GetFirmMasterCompletedEventArgs>(_proxyday_GetFirmMasterCompleted);
             base.IsLoading = false;
             listFirm = new List<GetFirmMaster>();
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<GetFirmMaster>>(e.Result, out listFirm, true))
@@ -1033,19 +1033,19 @@ namespace FenraTo.SystemSupport.ImportDataFile
             {
                 _loWebServer.Abort();
                 _loWebServer.SetPOATransitCompleted -= new EventHandler<SetPOATransitCompletedEventArgs>(_loWebServer_SetPOATransitCompleted);
-                _loWebServer.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
+                _loWebServer.getSettlementmasterCompleted -= new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
                 _loWebServer = null;
             }
             if (_proxyday != null)
             {
                 _proxyday.Abort();
-                _proxyday.GetFirmMasterCompleted -= new EventHandler<GetFirmMasterCompletedEventArgs>(_proxyday_GetFirmMasterCompleted);
+                _proxyday.GetFirmMasterCompleted -= new EventHandler<DayToDayProxy.GetFirmMasterCompletedEventArgs>(_proxyday_GetFirmMasterCompleted);
                 _proxyday = null;
             }
             if (_ReportDataProxy != null)
             {
                 _ReportDataProxy.Abort();
-                _ReportDataProxy.FiletoClszipCompleted -= new EventHandler<FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
+                _ReportDataProxy.FiletoClszipCompleted -= new EventHandler<ReportDataProxy.FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
                 _ReportDataProxy = null;
             }
             if (_ReportProgressDuplexProxy != null)
@@ -1057,7 +1057,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             if (mAddonProxy != null)
             {
                 mAddonProxy.Abort();
-                mAddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
+                mAddonProxy.GetRolesDetailsCompleted -= new EventHandler<AddonProxy.GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
                 mAddonProxy = null;
             }
             if (leExchBookType != null)

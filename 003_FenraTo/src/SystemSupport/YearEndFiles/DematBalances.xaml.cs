@@ -181,15 +181,15 @@ namespace FenraTo.SystemSupport.YearEndFiles
 				EndpointAddress endpointAdd = new EndpointAddress(app.Current_Url);
 				_AddonProxy.Endpoint.Address = endpointAdd;
 			}
-			_AddonProxy.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+			_AddonProxy.GetRolesDetailsCompleted += new EventHandler<AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
 			_AddonProxy.GetRolesDetailsAsync(OptionType == "bryearend646" ? "DEMATBALANCES" : "", "", "");
 		}
 
-		void _AddonProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+		void _AddonProxy_GetRolesDetailsCompleted(object sender, AddonProxy.GetRolesDetailsCompletedEventArgs e)
 		{
 			// The handler is removed first so that a later CheckRole call does not attach a second
 			// copy.
-			_AddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+			_AddonProxy.GetRolesDetailsCompleted -= new EventHandler<AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
 			if (e.Error != null) MessageHelper.Show(e.Error);
 			else if (e.Result != null && e.Result.Count > 0)
 				ActControl.EnableButton(ButtonType.OKButton, Convert.ToBoolean(e.Result[0]));
@@ -403,7 +403,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
 			if (_AddonProxy != null)
 			{
 				_AddonProxy.Abort();
-				_AddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+				_AddonProxy.GetRolesDetailsCompleted -= new EventHandler<AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
 				_AddonProxy = null;
 			}
 			if (cboExchangeBooktype != null)

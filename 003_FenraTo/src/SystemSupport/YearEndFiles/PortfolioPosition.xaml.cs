@@ -163,7 +163,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
                     ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
                     _ReportDataProxy = ServiceFactory.CreateMyReportsClient();
 
-                    _ReportDataProxy.FiletoClszipCompleted += new EventHandler<FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
+                    _ReportDataProxy.FiletoClszipCompleted += new EventHandler<ReportDataProxy.FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
                     // The server file name is handed back to build the zip that is offered for
                     // download.
                     _ReportDataProxy.FiletoClszipAsync(_Result[0].FileName, null);
@@ -217,9 +217,9 @@ namespace FenraTo.SystemSupport.YearEndFiles
         /// </summary>
         /// <param name="sender">The source of the event.</param>
         /// <param name="e">The <see cref="FenraTo.ReportDataProxy.FiletoClszipCompletedEventArgs"/> instance containing the event data.</param>
-        void _ReportDataProxy_FiletoClszipCompleted(object sender, FiletoClszipCompletedEventArgs e)
+        void _ReportDataProxy_FiletoClszipCompleted(object sender, ReportDataProxy.FiletoClszipCompletedEventArgs e)
         {
-            _ReportDataProxy.FiletoClszipCompleted -= new EventHandler<FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
+            _ReportDataProxy.FiletoClszipCompleted -= new EventHandler<ReportDataProxy.FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
             IsLoading = false;
             myFlipper.StopTimer();
             
@@ -290,7 +290,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
         {
             if (_ReportDataProxy != null)
             {
-                _ReportDataProxy.FiletoClszipCompleted -= new EventHandler<FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
+                _ReportDataProxy.FiletoClszipCompleted -= new EventHandler<ReportDataProxy.FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
                 ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
                 _ReportProgressDuplexProxy.MyportfoliotransferCompleted -= new EventHandler<AsyncCompletedEventArgs>(_ReportProgressDuplexProxy_MyportfoliotransferCompleted);
                 _ReportDataProxy.Abort();
