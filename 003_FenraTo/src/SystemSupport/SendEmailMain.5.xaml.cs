@@ -19,7 +19,7 @@ using System.Windows.Media.Animation;
 
 namespace FenraTo.SystemSupport
 {
-	public partial class SendEmailMain : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+	public partial class SendEmailMain : BaseControl, IBaseControl, IComponentConnector
 	{
 		private void DuplexInitialMrgin_PDFCompleted(object sender, EventArgs e)
 		{

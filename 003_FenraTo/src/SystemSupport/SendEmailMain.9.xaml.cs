@@ -26,7 +26,7 @@ using FenraTo.SystemSupportProxy;
 
 namespace FenraTo.SystemSupport
 {
-    public partial class SendEmailMain : AppControls.BaseControl, AppControls.IBaseControl, IComponentConnector, IStyleConnector
+    public partial class SendEmailMain : AppControls.BaseControl, AppControls.IBaseControl, IComponentConnector
     {
         /// <summary>
         /// Tears the screen down on close. Each service client has its completion handlers removed
