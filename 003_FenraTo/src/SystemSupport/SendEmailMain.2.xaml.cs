@@ -480,7 +480,7 @@ namespace FenraTo.SystemSupport
                         _ReportProgressDuplexProxy = ServiceFactory.CreateReportProgressServiceClient();
                         _ReportProgressDuplexProxy.GeneratePdfCompleted += new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(proxy_GeneratePdfCompleted);
                         _ReportProgressDuplexProxy.GeneratePdfAsync(xmlFile,
-                        passingdate.Date.ToString("dd/MMM/yyyy"), filepath, AlternateColor, tnMergedRelease, strAppendParamter, VFinance, tnGSTContract, "", 1, tnClearingContractReport, "", "", "", "", "", "");
+                        param.dttransdate.Date.ToString("dd/MMM/yyyy"), filepath, AlternateColor, tnMergedRelease, strAppendParamter, VFinance, tnGSTContract, "", 1, tnClearingContractReport, "", "", "", "", "", "");
                         ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(proxy_PdfGeneratedCountReceived);
                         ServiceFactory.PdfGeneratedCountReceived += new ServiceFactory.PdfGeneratedCountRecd(proxy_PdfGeneratedCountReceived);
 

@@ -285,7 +285,6 @@ namespace FenraTo.SystemSupport
 			Contractclientcode = null;
 			ContractCount = 0;
 			cpmrvalue = 0;
-			dailymultidata = null;
 			dematclientcode = null;
 			DematCount = 0;
 			DematFinCount = 0;
