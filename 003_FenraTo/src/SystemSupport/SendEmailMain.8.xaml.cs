@@ -36,7 +36,7 @@ namespace FenraTo.SystemSupport
                 // List<ReportStatus>. Any failure here, or anywhere below, goes to the catch,
                 // which swallows it. When that happens, no panel is refreshed and nothing is
                 // reported.
-                var _Result = (List<ReportStatus>)TalteTra.Serialization.Server.Deserialize(_ReportStatus.ClientDetails);
+                var _Result = (List<ReportStatus>)Serialization.Server.Deserialize(_ReportStatus.ClientDetails);
                 foreach (var item in _Result)
                 {
                     // Writes one log line for each reported pair, whether or not any list holds a
