@@ -2,7 +2,6 @@ using AppControls;
 using DevExpress.Xpf.Data;
 using TalteTra;
 using Model;
-using SolvoRa;
 using FenraTo.ReportDataProxy;
 using Serialization;
 using System;
@@ -94,9 +93,6 @@ namespace FenraTo.SystemSupport
             return strInnerQuery;
         }
 
-        string Contractclientcode = string.Empty;
-
-        int contractangleselection = 1;
         public bool IsLedgerTableUsed { get; set; }
 
         public string CreateQueryForFinanceFilter()

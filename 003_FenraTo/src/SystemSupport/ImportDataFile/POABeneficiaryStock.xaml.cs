@@ -23,7 +23,6 @@ using DevExpress.Xpf.Charts;
 using System.Windows.Threading;
 using System.Reflection;
 using Model;
-using SolvoRa;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Editors;
 using FenraTo.AddonProxy;
