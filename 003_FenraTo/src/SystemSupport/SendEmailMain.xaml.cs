@@ -142,6 +142,13 @@ namespace FenraTo.SystemSupport
         ReportDataProxy.MyServiceClient _TransDataProxy = null;
         ReportProgressDuplexProxy.ReportProgressServiceClient _TransactProgLSerClient = null;
         int TransCount = 0;
+        bool Formloding = false;
+        string[] _Exchanges = null;
+        int cpmrvalue = 0;
+        DateTime DematStartdt;
+        DateTime DematEnddt;
+        DateTime fromdt;
+        DateTime todt;
         string checkStatus = string.Empty;
         Model.ComboBoxSource fillsegment = new Model.ComboBoxSource();
         List<Model.Productdesc> listproduct = new List<Model.Productdesc>();

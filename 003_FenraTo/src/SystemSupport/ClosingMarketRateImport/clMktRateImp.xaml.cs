@@ -198,7 +198,7 @@ namespace FenraTo.SystemSupport.ClosingMarketRateImport
                 }
                 else
                 {
-                    OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
+                    Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
                     UploadControl UploadProgressBar = new UploadControl();
                     openFileDialog.Filter = "(*.*)|*.*";
                     openFileDialog.Multiselect = false;

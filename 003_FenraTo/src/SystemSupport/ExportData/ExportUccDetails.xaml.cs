@@ -372,7 +372,7 @@ namespace FenraTo.SystemSupport.ExportData
                             tnTotalrecord = Selectedexch.Count;
                             foreach (UccExchwithFirm lcexch in Selectedexch)
                             {
-                                OpenFileDialog openPSPICSVDialog = new OpenFileDialog();
+                                Microsoft.Win32.OpenFileDialog openPSPICSVDialog = new Microsoft.Win32.OpenFileDialog();
                                 AppControls.UploadControl UploadIncome = new AppControls.UploadControl();
                                 openPSPICSVDialog.Filter = "(*.*)|*.*";
                                 openPSPICSVDialog.Multiselect = false;
@@ -412,7 +412,7 @@ namespace FenraTo.SystemSupport.ExportData
                         {
                             if (firm.NSelect)
                             {
-                                OpenFileDialog openPSPICSVDialog = new OpenFileDialog();
+                                Microsoft.Win32.OpenFileDialog openPSPICSVDialog = new Microsoft.Win32.OpenFileDialog();
                                 AppControls.UploadControl UploadIncome = new AppControls.UploadControl();
                                 openPSPICSVDialog.Filter = "(*.*)|*.*";
                                 openPSPICSVDialog.Multiselect = false;
@@ -636,7 +636,7 @@ namespace FenraTo.SystemSupport.ExportData
                 ErrorWindow.Result result = MessageHelper.Show("Would you like to Import File?", "File Import", MsgBoxBtnType.OkCancel);
                 if (result == ErrorWindow.Result.Ok)
                 {
-                    OpenFileDialog openPSPICSVDialog = new OpenFileDialog { Filter = "(*.*)|*.*", Multiselect = false };
+                    Microsoft.Win32.OpenFileDialog openPSPICSVDialog = new Microsoft.Win32.OpenFileDialog { Filter = "(*.*)|*.*", Multiselect = false };
                               
                     if (openPSPICSVDialog.ShowDialog() == true)
                     {

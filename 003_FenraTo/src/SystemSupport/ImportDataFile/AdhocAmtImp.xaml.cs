@@ -31,7 +31,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
         private string OptionName = string.Empty;
         private List<tbllds> lstShortcutInfo = null;
         private UploadControl UploadVar1 = null;
-        OpenFileDialog objDialog = null;
+        Microsoft.Win32.OpenFileDialog objDialog = null;
         App app = (App)Application.Current;
         private string lcFilePathName = string.Empty;
         
@@ -290,7 +290,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
         {
             try
             {
-                objDialog = new OpenFileDialog();
+                objDialog = new Microsoft.Win32.OpenFileDialog();
                 UploadVar1 = new UploadControl();
                 objDialog.Filter = "(*.*)|*.*";
                 objDialog.Multiselect = false;

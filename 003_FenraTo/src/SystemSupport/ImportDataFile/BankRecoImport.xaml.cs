@@ -858,7 +858,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 BankRecoImportSC objs = tblBankRecoImport.DataControl.SelectedItem as BankRecoImportSC;
                 if (objs == null) return;
 
-                OpenFileDialog FileDialog = new OpenFileDialog();
+                Microsoft.Win32.OpenFileDialog FileDialog = new Microsoft.Win32.OpenFileDialog();
                 UploadControl UploadProgressBar = new UploadControl();
 
                 FileDialog.Filter = "(*.*)|*.*";

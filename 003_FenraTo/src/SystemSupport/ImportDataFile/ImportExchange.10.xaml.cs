@@ -212,7 +212,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 if (mCurrentRow == null)
                     return;
 
-                OpenFileDialog fs = new OpenFileDialog();
+                Microsoft.Win32.OpenFileDialog fs = new Microsoft.Win32.OpenFileDialog();
 
                 // A row that already holds a path to an existing file reuses that file without
                 // opening the dialog. A blank or missing path shows the dialog instead.
@@ -247,7 +247,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 if (mCurrentRow == null)
                     return;
 
-                OpenFileDialog fs = new OpenFileDialog();
+                Microsoft.Win32.OpenFileDialog fs = new Microsoft.Win32.OpenFileDialog();
                 UploadControl mUploadContriol = new UploadControl();
                 if (OptionName == "brImpindfile2331" || OptionName == "brImpindfile2332" || OptionName == "brImpindfile2337" || OptionName == "brImpindfile2538" || 
                     OptionName == "brexpindfl2367" || OptionName == "brImpindfile2338" || OptionName == "brexpindfl2346" || OptionName == "brImportUtil2370" ||

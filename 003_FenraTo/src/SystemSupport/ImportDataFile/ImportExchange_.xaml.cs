@@ -335,11 +335,11 @@ namespace FenraTo.SystemSupport.ImportDataFile
 		{
 			get
 			{
-				return afdi;
+				return _isLoaded;
 			}
 			set
 			{
-				afdi = value;
+				_isLoaded = value;
 			}
 		}
 		#endregion

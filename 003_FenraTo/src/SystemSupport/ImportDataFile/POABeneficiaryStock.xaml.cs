@@ -654,7 +654,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
         {
             try
             {
-                OpenFileDialog OpenDiaglog = new OpenFileDialog();
+                Microsoft.Win32.OpenFileDialog OpenDiaglog = new Microsoft.Win32.OpenFileDialog();
                 UploadControl ctlUploadFile = new UploadControl();
 
                 OpenDiaglog.Filter = "(*.*)|*.*";
@@ -691,7 +691,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
         {
             try
             {
-                OpenFileDialog OpenDiaglog = new OpenFileDialog();
+                Microsoft.Win32.OpenFileDialog OpenDiaglog = new Microsoft.Win32.OpenFileDialog();
                 UploadControl ctlUploadFile = new UploadControl();
 
                 OpenDiaglog.Filter = "(*.*)|*.*";

@@ -27,10 +27,10 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             this.Loaded -= SystemConfig_Loaded;
             // Company, user and IP address are set before the scan so they are present in the
             // record whatever the scan manages to fill.
-            _SystemConfigure.CFIRMNUMBER = this.CurrentCompany.Firmnumber;
-            _SystemConfigure.COPERATOR = this.CurrentUser.Userid;
-            _SystemConfigure.CIPADDRESS = this.CurrentUser.MyIpAddress;
-            txtUserID.Text = this.CurrentUser.Userid;
+            _SystemConfigure.CFIRMNUMBER = CurrentCompany.Firmnumber;
+            _SystemConfigure.COPERATOR = CurrentUser.Userid;
+            _SystemConfigure.CIPADDRESS = CurrentUser.MyIpAddress;
+            txtUserID.Text = CurrentUser.Userid;
             UpdateSystemConfig();
             // The button stays disabled until the scan has returned, so a click always sends a
             // record that has been through the scan. If the scan throws, the button is still

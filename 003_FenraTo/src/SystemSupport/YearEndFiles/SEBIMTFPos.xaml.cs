@@ -353,7 +353,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
             {
                 ExchSpanMarginSC ExchFileRow = vwSEBIMTFPos.DataControl.SelectedItem as ExchSpanMarginSC;
                 if (ExchFileRow == null) return;
-                OpenFileDialog dlg = new OpenFileDialog();
+                Microsoft.Win32.OpenFileDialog dlg = new Microsoft.Win32.OpenFileDialog();
                 UploadControl UploadProgressBar = new UploadControl();
                 dlg.Multiselect = false;
 
