@@ -150,6 +150,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
         /// New or Modify.
         /// </summary>
         int AddEditFlag = 0;
+        private string _SVCName = string.Empty;
         /// <summary>
         /// Defining WCF Instance Object
         /// </summary>

@@ -488,7 +488,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
                 else if (e.Column.FieldName == "NFINALRATE" && !string.IsNullOrWhiteSpace(Convert.ToString(e.Value)) && Convert.ToString(e.OldValue) != Convert.ToString(e.Value))
                 {
                     ModAutoUploadResponse ModAutoUploadResponse = e.Row as ModAutoUploadResponse;
-                    Result MessageShow = Result.OK;
+                    ErrorWindow.Result MessageShow = ErrorWindow.Result.OK;
                     if (ModAutoUploadResponse.CBUYSELL.Equals("B"))
                     {
                         if (Convert.ToDouble(e.Value) > ((ModAutoUploadResponse.NMARKETRATE * tnMaxbrokallowed / 100) + ModAutoUploadResponse.NMARKETRATE))
@@ -503,7 +503,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
                             MessageShow = MessageHelper.Show("Brokerage Exceeds " + tnMaxbrokallowed + " %. Accept the Rate", "Maximum Brokerage Problem");
                         }
                     }
-                    if (MessageShow == Result.YES)
+                    if (MessageShow == ErrorWindow.Result.YES)
                     {
                         ModAutoUploadResponse.NFINALRATE = ModAutoUploadResponse.NORIGFINALRATE;
                     }
@@ -519,7 +519,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
                         Reciprocal.NQUANTITY = LastEnterQry;
                         loGrid.SetCellValue(e.RowHandle, loGrid.Columns["NQUANTITY"], LastEnterQry);
                         var Dr = MessageHelper.Show("Entered Quantity cannot be greater than Actual Quantity");
-                        if (Dr == Result.OK)
+                        if (Dr == ErrorWindow.Result.OK)
                         {
                             this.Dispatcher.BeginInvoke(() =>
                             {
@@ -1030,7 +1030,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
         private void SaveClick()
         {
             Result dr = MessageHelper.Show("Save Data", "Permanent Data Store", MsgBoxBtnType.YesNo);
-            if (dr == Result.OK)
+            if (dr == ErrorWindow.Result.OK)
             {
             }
 
@@ -1121,7 +1121,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
                 if (CountQuantity > TotalStock)
                 {
                     var Dr = MessageHelper.Show("Entered Quantity cannot be greater than Actual Quantity");
-                    if (Dr == Result.OK)
+                    if (Dr == ErrorWindow.Result.OK)
                     {
                         this.Dispatcher.BeginInvoke(() =>
                         {
@@ -1136,7 +1136,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
 
                 Result DR = MessageHelper.Show("Would you like to Update the Split Quantity", "Update Confirm", MsgBoxBtnType.YesNoCancel);
 
-                if (DR == Result.OK)
+                if (DR == ErrorWindow.Result.OK)
                 {
                     obj.SplitFlag = "";
                     var tmpMainList = loGrid.ItemsSource as List<ModAutoUploadResponse>;
@@ -1754,7 +1754,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
 
 
                     var Dr = MessageHelper.Show(e.Error.Message);
-                    if (Dr == Result.OK)
+                    if (Dr == ErrorWindow.Result.OK)
                     {
 
                         this.Dispatcher.BeginInvoke(() =>
