@@ -321,7 +321,7 @@ namespace FenraTo.SystemSupport
         {
             this.IsLoading = true;
             _proxysystem = ServiceFactory.CreateSystemSupportClient();
-            _proxysystem.getreportdetailsCompleted += new EventHandler<getreportdetailsCompletedEventArgs>(_proxysystem_getreportdetailsCompleted);
+            _proxysystem.getreportdetailsCompleted += new EventHandler<SystemSupportProxy.getreportdetailsCompletedEventArgs>(_proxysystem_getreportdetailsCompleted);
             // CalledFrom is passed as both arguments.
             _proxysystem.getreportdetailsAsync(CalledFrom, CalledFrom);
         }

@@ -93,7 +93,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
 			// aborted before they are released.
 			if (objQuanevo != null)
 			{
-				objQuanevo.getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+				objQuanevo.getSettlementDetailsCompleted -= new EventHandler<QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
 				objQuanevo = null;
 			}
 			if (loWebSrv != null)

@@ -567,7 +567,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             if (_PrintOptionsSC.OutputIndex != 2)
             {
                 mClient = ServiceFactory.CreateSystemSupportClient();
-                mClient.getDosInternetTradingvolumeCompleted += new EventHandler<getDosInternetTradingvolumeCompletedEventArgs>(mClient_getDosInternetTradingvolumeCompleted);
+                mClient.getDosInternetTradingvolumeCompleted += new EventHandler<SystemSupportProxy.getDosInternetTradingvolumeCompletedEventArgs>(mClient_getDosInternetTradingvolumeCompleted);
                 mClient.getDosInternetTradingvolumeAsync(chkDt.IsChecked.GetValueOrDefault() && chkDt.IsChecked.HasValue ? 1 : 0,
                                                                                       dtFrom.DateTime,
                                                                                       dtTo.DateTime,

@@ -1029,7 +1029,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
 
         private void SaveClick()
         {
-            Result dr = MessageHelper.Show("Save Data", "Permanent Data Store", MsgBoxBtnType.YesNo);
+            ErrorWindow.Result dr = MessageHelper.Show("Save Data", "Permanent Data Store", MsgBoxBtnType.YesNo);
             if (dr == ErrorWindow.Result.OK)
             {
             }
@@ -1134,7 +1134,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
             loSplit.Closed += (s, e) =>
             {
 
-                Result DR = MessageHelper.Show("Would you like to Update the Split Quantity", "Update Confirm", MsgBoxBtnType.YesNoCancel);
+                ErrorWindow.Result DR = MessageHelper.Show("Would you like to Update the Split Quantity", "Update Confirm", MsgBoxBtnType.YesNoCancel);
 
                 if (DR == ErrorWindow.Result.OK)
                 {

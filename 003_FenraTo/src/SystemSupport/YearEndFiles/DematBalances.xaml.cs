@@ -102,7 +102,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
 				}
 			}
 			catch (Exception ex)
-			{				LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+			{				LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 			}
 		}
 		/// <summary>
@@ -201,7 +201,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
 				SetBooktypeAsperExch();
 			}
 			catch (Exception ex)
-			{				LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+			{				LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 			}
 		}
 		private void ccboBooktype_SelectedIndexchanged(object sender, RoutedEventArgs e)
@@ -302,7 +302,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
 				loRetList = null;
 			}
 			catch (Exception ex)
-			{				LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+			{				LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 			}
 		}
 
@@ -341,7 +341,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
 				}
 			}
 			catch (Exception ex)
-			{				LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+			{				LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 			}
 		}
 		#endregion

@@ -149,7 +149,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
         private void ServiceFactory_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
         {
             LoadingText = "Updating In Process";
-            FenraTo.ReportProgressDuplexProxy.ReportStatusByre _ReportStatus = e.ReportStatusn;
+            Model.ReportStatusByre _ReportStatus = e.ReportStatusn;
             List<Model.ReportStatus> _Result = (List<Model.ReportStatus>)Serialization.Server.Deserialize(_ReportStatus.ClientDetails);
             // Only the first status entry is read. A file name wins over an error description, and
             // an entry with neither leaves the handler hooked to wait for the next update.
