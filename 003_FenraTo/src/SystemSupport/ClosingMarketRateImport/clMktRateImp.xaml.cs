@@ -648,7 +648,7 @@ namespace FenraTo.SystemSupport.ClosingMarketRateImport
                             }
                             else
                             {
-                                List<ModClMktBkpTyp> futChkLst = objClMktRate.Where(x => x.DTRANDATE > DateTime.Today).ToList();
+                                futChkLst = objClMktRate.Where(x => x.DTRANDATE > DateTime.Today).ToList();
                                 if (futChkLst.Count > 0)
                                 {
                                     MessageHelper.Show("Transaction Date cannot be greater than Today's Date", "Transaction Date Problem");

@@ -452,8 +452,8 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
                 loString.Add(new StringArr { strArr = lcOperator });
                 lcXmlFileName = "MobileLogin" + Guid.NewGuid().ToString() + ".txt";
                 var serializedmeneuString = ServerSerialization.Client.Serialize(loString);
-                var byteArray = DeCompressor.GetCompressedByteArray(serializedmeneuString);
-                objUploader = new Uploader(lcXmlFileName, byteArray);
+                var loginByteArray = DeCompressor.GetCompressedByteArray(serializedmeneuString);
+                objUploader = new Uploader(lcXmlFileName, loginByteArray);
                 objUploader.FileUploadCompleted += new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(objUploader_FileUploadCompleted);
                 objUploader.StartUpload();
                 return;
