@@ -4,7 +4,6 @@ using TalteTra;
 using FenraTo;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;
-using FenraTo.SettingsHelper;
 using FenraTo.SystemSupportProxy;
 using Microsoft.Win32;
 using Model;
@@ -377,7 +376,7 @@ namespace FenraTo.SystemSupport
             loMainWebSrv.getSettlementmasterCompleted += loMainWebSrv_getSettlementmasterCompleted;
             loMainWebSrv.getSettlementmasterAsync(9, "", "", 0, param.dttransdate);
         }
-        void loMainWebSrv_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        void loMainWebSrv_getSettlementmasterCompleted(object sender, MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
             try
             {

@@ -1,7 +1,6 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo.AddonProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.MasterProxy;
@@ -21,22 +20,6 @@ namespace FenraTo.SystemSupport
     /// </summary>
     public partial class SendEmailMain : BaseControl, IBaseControl
     {
-        SystemSupportServiceClient _proxysystem;
-        AddonServiceClient mOptionHistory;
-        MasterServiceClient _proxymaster;
-        List<Model.ListContainer> mContainer;
-        string OptionType;
-        MainReportsServiceClient _proxymain;
-        string checkStatus;
-
-        ComboBoxSource fillsegment;
-        List<Productdesc> listproduct;
-        modSendEmail param { get; set; }
-
-        List<Model.ReportDetailsEmailSend> listreports { get; set; }
-        List<SendEmailClientDetails> listClients { get; set; }
-
-        List<SendReadStatus> SendStatus { get; set; }
 
         /// <summary>
         /// refresh click
@@ -338,7 +321,7 @@ namespace FenraTo.SystemSupport
         {
             this.IsLoading = true;
             _proxysystem = ServiceFactory.CreateSystemSupportClient();
-            _proxysystem.getreportdetailsCompleted += new EventHandler<getreportdetailsCompletedEventArgs>(_proxysystem_getreportdetailsCompleted);
+            _proxysystem.getreportdetailsCompleted += new EventHandler<SystemSupportProxy.getreportdetailsCompletedEventArgs>(_proxysystem_getreportdetailsCompleted);
             // CalledFrom is passed as both arguments.
             _proxysystem.getreportdetailsAsync(CalledFrom, CalledFrom);
         }

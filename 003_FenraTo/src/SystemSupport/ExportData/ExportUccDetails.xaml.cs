@@ -13,10 +13,8 @@ using System.Collections.ObjectModel;
 using FenraTo.SystemSupportProxy;
 using FenraTo.LDErrorWriter;
 using AppControls;
-using TalteTra.NewReport;
 using DevExpress.Xpf.Grid;
 using System.Globalization;
-using LDMain.ServerServices;
 using DevExpress.Xpf.Printing;
 using Microsoft.Win32;
 using System.Reflection;
@@ -374,7 +372,7 @@ namespace FenraTo.SystemSupport.ExportData
                             tnTotalrecord = Selectedexch.Count;
                             foreach (UccExchwithFirm lcexch in Selectedexch)
                             {
-                                OpenFileDialog openPSPICSVDialog = new OpenFileDialog();
+                                Microsoft.Win32.OpenFileDialog openPSPICSVDialog = new Microsoft.Win32.OpenFileDialog();
                                 AppControls.UploadControl UploadIncome = new AppControls.UploadControl();
                                 openPSPICSVDialog.Filter = "(*.*)|*.*";
                                 openPSPICSVDialog.Multiselect = false;
@@ -414,7 +412,7 @@ namespace FenraTo.SystemSupport.ExportData
                         {
                             if (firm.NSelect)
                             {
-                                OpenFileDialog openPSPICSVDialog = new OpenFileDialog();
+                                Microsoft.Win32.OpenFileDialog openPSPICSVDialog = new Microsoft.Win32.OpenFileDialog();
                                 AppControls.UploadControl UploadIncome = new AppControls.UploadControl();
                                 openPSPICSVDialog.Filter = "(*.*)|*.*";
                                 openPSPICSVDialog.Multiselect = false;
@@ -638,7 +636,7 @@ namespace FenraTo.SystemSupport.ExportData
                 ErrorWindow.Result result = MessageHelper.Show("Would you like to Import File?", "File Import", MsgBoxBtnType.OkCancel);
                 if (result == ErrorWindow.Result.Ok)
                 {
-                    OpenFileDialog openPSPICSVDialog = new OpenFileDialog { Filter = "(*.*)|*.*", Multiselect = false };
+                    Microsoft.Win32.OpenFileDialog openPSPICSVDialog = new Microsoft.Win32.OpenFileDialog { Filter = "(*.*)|*.*", Multiselect = false };
                               
                     if (openPSPICSVDialog.ShowDialog() == true)
                     {

@@ -4,22 +4,18 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using FenraTo.AddonProxy;
-using LDMain.BaseWindow;
 using FenraTo.MasterProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.SystemSupportProxy;
 using System;
 using System.ServiceModel;
 using System.Windows;
-using AppControls.DataGridColumn;
 using DevExpress.XtraReports.Parameters;
 using DevExpress.Xpf.LayoutControl;
-using LDMain.BrokerageUploadProxy;
 using Microsoft.Win32;
 using System.Windows.Controls;
 using FenraTo.ImportProxy;
 using FenraTo.SystemSupport.TransactionUpload;
-using LDAddon.Bll;
 #endregion
 
 namespace FenraTo.SystemSupport.ImportDataFile
@@ -97,7 +93,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
 			// aborted before they are released.
 			if (objQuanevo != null)
 			{
-				objQuanevo.getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+				objQuanevo.getSettlementDetailsCompleted -= new EventHandler<QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
 				objQuanevo = null;
 			}
 			if (loWebSrv != null)
@@ -339,11 +335,11 @@ namespace FenraTo.SystemSupport.ImportDataFile
 		{
 			get
 			{
-				return afdi;
+				return _isLoaded;
 			}
 			set
 			{
-				afdi = value;
+				_isLoaded = value;
 			}
 		}
 		#endregion
