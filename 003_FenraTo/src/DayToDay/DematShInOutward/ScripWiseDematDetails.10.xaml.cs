@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Data;
-using Model = global::Model;
 using FenraTo.LDErrorWriter;
 using System.Windows.Controls;
 using AppControls;

@@ -9,7 +9,6 @@ using System.Windows.Input;
 using System.Windows.Markup;
 using System.Windows.Media.Animation;
 using DevExpress.Xpf.Editors;
-using Model = global::Model;
 using FenraTo.DayToDayProxy;
 using FenraTo.MasterProxy;
 using FenraTo.AddonProxy;

@@ -7,7 +7,6 @@ using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using Model;
-using Model = global::Model;
 
 namespace FenraTo.DayToDay.Demat_Stock_Transfer
 {

@@ -9,7 +9,6 @@ using DevX = DevExpress.Xpf;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
-using Model = global::Model;
 using TalteTra;
 using DevExpress.Xpf.LayoutControl;
 using System.ServiceModel;
