@@ -8,6 +8,7 @@ using System.Windows.Documents;
 using System.Windows.Media;
 using Microsoft.Win32;
 using AppControls;
+using Model;
 using System.Data.OleDb;
 using System.Globalization;
 using FenraTo.MainReportProxy;

@@ -10,6 +10,7 @@ using System.Windows.Ink;
 using System.Windows.Input;
 using System.Windows.Media.Animation;
 using AppControls;
+using Model;
 using DevExpress.Xpf.Editors;
 using System.Windows.Interactivity;
 using System.Reflection;
