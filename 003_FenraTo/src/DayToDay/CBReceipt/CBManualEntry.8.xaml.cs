@@ -60,6 +60,10 @@ namespace FenraTo.DayToDay.CBReceipt
         private LayoutGroup lgpdf;
         private LayoutItem lypdf;
         private PdfViewerControl pdfViewer;
+        private GridColumn colAcCode;
+        private GridColumn colDrAmount;
+        private GridColumn colCrAmount;
+        private GridColumn colBankName;
 
         /// <summary>
         /// Builds the whole screen in code; every control and grid column must exist here before

@@ -19,6 +19,8 @@ namespace FenraTo.DayToDay.ShareIODemat
     {
         private sealed partial class uv
         {
+            public BenToClientSC _BentoCl;
+
             /// <summary>
             /// Compares the scrip code against COMPCODE with surrounding whitespace trimmed, but
             /// compares every other key as it stands, so a padded client or DP value still fails to
@@ -29,8 +31,6 @@ namespace FenraTo.DayToDay.ShareIODemat
 
         private sealed class uw
         {
-            public BenToClient.uu aiam;
-
             public BenToClientSC _BentoCl;
 
             /// <summary>
