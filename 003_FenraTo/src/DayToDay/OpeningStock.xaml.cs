@@ -353,7 +353,7 @@ namespace FenraTo.DayToDay
                 else if (lcFilter == "0-9") tcSubString = " and (ascii(Substr(Company.Fibsacct, 1,1)) < 65 or ascii(Substr(Company.Fibsacct, 1,1)) > 90)";
                 else tcSubString = " and Company.Fibsacct like '" + lcFilter.Replace("'", "''") + "%' ";
                 mSearchBox.GridControl.ShowLoadingPanel = true;
-                mClient.SearchCashCompanyMasterCompleted += new EventHandler<SearchCashCompanyMasterCompletedEventArgs>(mClient_SearchCashCompanyMasterCompleted);
+                mClient.SearchCashCompanyMasterCompleted += new EventHandler<FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs>(mClient_SearchCashCompanyMasterCompleted);
                 mClient.SearchCashCompanyMasterAsync("", tcSubString, "Button");
                 mSearchBox.RadioButtonChecked -= mSearchBox_RadioButtonChecked;
             }            
@@ -746,7 +746,7 @@ namespace FenraTo.DayToDay
             }
             else if (CheckingScripCd != scrpcode)
             {
-                mClient.SearchCashCompanyMasterCompleted += new EventHandler<SearchCashCompanyMasterCompletedEventArgs>
+                mClient.SearchCashCompanyMasterCompleted += new EventHandler<FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs>
                     ((src, eE) =>
                     {                        
                         IsLoading = false;
@@ -988,7 +988,7 @@ namespace FenraTo.DayToDay
         #endregion
 
         #region ScripProxyMethods
-        private void mClient_SearchCashCompanyMasterCompleted(object sender, SearchCashCompanyMasterCompletedEventArgs e)
+        private void mClient_SearchCashCompanyMasterCompleted(object sender, FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs e)
         {            
             mClient.SearchCashCompanyMasterCompleted -= mClient_SearchCashCompanyMasterCompleted;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out mListContainer, true))

@@ -929,14 +929,14 @@ namespace FenraTo.DayToDay.DematShInOutward
                     Filter = " where (ascii(Substr(Fibsacct, 1,1)) < 65 or ascii(Substr(Fibsacct, 1,1)) > 90)";
                 else
                     Filter = " where Fibsacct like '" + lcFilter + "%' ";
-                mClient.SearchCashCompanyMasterCompleted += new EventHandler<SearchCashCompanyMasterCompletedEventArgs>(mClient_SearchCashCompanyMasterCompleted);
+                mClient.SearchCashCompanyMasterCompleted += new EventHandler<FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs>(mClient_SearchCashCompanyMasterCompleted);
                 mSearchBox.RadioButtonChecked -= mSearchBox_RadioButtonChecked;
                 mClient.SearchCashCompanyMasterAsync(String.Empty, Filter, "Button");
                 mSearchBox.GridControl.ShowLoadingPanel = true;
             }
         }      
 
-        void mClient_SearchCashCompanyMasterCompleted(object sender, SearchCashCompanyMasterCompletedEventArgs e)
+        void mClient_SearchCashCompanyMasterCompleted(object sender, FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs e)
         {
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out mListContainer, true))
             {

@@ -541,7 +541,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
         }
 
-        private void mclient2_getClientlisttableCompleted(object s, getClientlisttableCompletedEventArgs arg)
+        private void mclient2_getClientlisttableCompleted(object s, FenraTo.AddonProxy.getClientlisttableCompletedEventArgs arg)
         {
             try
             {

@@ -484,11 +484,11 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
 
         #region Option History
 
-        void mOptionHistory_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void mOptionHistory_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
             // The handler unsubscribes itself first, so each request gets exactly one callback
             // even though the service client is reused.
-            mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+            mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
 
             if (e.Error != null)
                 MessageHelper.Show(e.Error);

@@ -26,14 +26,14 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
     {
         #region WCF-Events
 
-        private void loMainWebSrv_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        private void loMainWebSrv_getSettlementmasterCompleted(object sender, FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
             try
             {
                 // Handlers are detached at the start of each completion. A later call attaches a
                 // fresh handler, so leaving this one attached would make it run twice for one
                 // reply.
-                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
+                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
                 IsLoading = false;
                 // Clears the other firm's book-type selector on the NBFC form, because a new date
                 // makes the earlier selection no longer valid.
@@ -400,7 +400,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                             // stays on until that reply arrives.
                             IsLoading = true;
                             _proxySys = ServiceFactory.CreateSystemSupportClient();
-                            _proxySys.getBranchCodeCompleted += new EventHandler<getBranchCodeCompletedEventArgs>(_proxySys_getBranchCodeCompleted);
+                            _proxySys.getBranchCodeCompleted += new EventHandler<FenraTo.SystemSupportProxy.getBranchCodeCompletedEventArgs>(_proxySys_getBranchCodeCompleted);
                             _proxySys.getBranchCodeAsync(null);
                         }
                         else if (FormType == "brDematStock2889" || FormType == "brDematStock2893")
@@ -481,12 +481,12 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
 
         }
 
-        private void _proxySys_getBranchCodeCompleted(object sender, getBranchCodeCompletedEventArgs e)
+        private void _proxySys_getBranchCodeCompleted(object sender, FenraTo.SystemSupportProxy.getBranchCodeCompletedEventArgs e)
         {
             try
             {
                 IsLoading = false;
-                _proxySys.getBranchCodeCompleted -= new EventHandler<getBranchCodeCompletedEventArgs>(_proxySys_getBranchCodeCompleted);
+                _proxySys.getBranchCodeCompleted -= new EventHandler<FenraTo.SystemSupportProxy.getBranchCodeCompletedEventArgs>(_proxySys_getBranchCodeCompleted);
                 if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out mContainer ,true))
                 {
                     if (mContainer != null)

@@ -749,7 +749,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 else
                     tcSubString = tcSubString + " And fibsacct like '" + lcFilter + "%' ";
                 frmSearch.GridControl.ShowLoadingPanel = true;
-                mclient2.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mclient2_getClientlisttableCompleted);
+                mclient2.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mclient2_getClientlisttableCompleted);
                 mclient2.getClientlisttableAsync(17, 0, "Ldfibs", "Fibsacct1", tcSubString, "", "Oracle", "ClientCall");
             }
         }
@@ -758,10 +758,10 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
         /// <summary>
         /// After getting the result from service will bind to the grid
         /// </summary>
-        private void mclient2_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        private void mclient2_getClientlisttableCompleted(object sender, FenraTo.AddonProxy.getClientlisttableCompletedEventArgs e)
         {
             IsLoading = false;
-            mclient2.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(mclient2_getClientlisttableCompleted);
+            mclient2.getClientlisttableCompleted -= new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mclient2_getClientlisttableCompleted);
             List<ListContainer> lstContainer = new List<ListContainer>();
             frmSearch.GridControl.ShowLoadingPanel = false;
             if (DeCompressor.ErrorHandle(e.Error, "", null))
@@ -894,7 +894,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 else
                     tcSubString = " and Company.Fibsacct like '" + lcFilter + "%' ";
                 mSearchBox.GridControl.ShowLoadingPanel = true;
-                mClient.SearchCashCompanyMasterCompleted += new EventHandler<SearchCashCompanyMasterCompletedEventArgs>(mClient_SearchCashCompanyMasterCompleted);
+                mClient.SearchCashCompanyMasterCompleted += new EventHandler<FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs>(mClient_SearchCashCompanyMasterCompleted);
                 mClient.SearchCashCompanyMasterAsync("", tcSubString, "Button");
                 mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
             }
@@ -903,9 +903,9 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
         /// <summary>
         /// after getting the data from service will bind it to grid
         /// </summary>
-        private void mClient_SearchCashCompanyMasterCompleted(object sender, SearchCashCompanyMasterCompletedEventArgs e)
+        private void mClient_SearchCashCompanyMasterCompleted(object sender, FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs e)
         {
-            mClient.SearchCashCompanyMasterCompleted -= new EventHandler<SearchCashCompanyMasterCompletedEventArgs>(mClient_SearchCashCompanyMasterCompleted);
+            mClient.SearchCashCompanyMasterCompleted -= new EventHandler<FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs>(mClient_SearchCashCompanyMasterCompleted);
             if (DeCompressor.ErrorHandle(e.Error, "", null))
             {
                 if (DeCompressor.Execute<List<ListContainer>>(e.Result, out mListContainer, true))

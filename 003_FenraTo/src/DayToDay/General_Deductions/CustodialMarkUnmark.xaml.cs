@@ -899,7 +899,7 @@ namespace FenraTo.DayToDay.General_Deductions
                         if (tcOptionType == "brGeneralDed1952" || tcOptionType == "brGeneralDed116")
                             _tnRptId = 1;
 
-                        mclient2.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mclient2_getClientlisttableCompleted);
+                        mclient2.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mclient2_getClientlisttableCompleted);
                         mclient2.getClientlisttableAsync(_tnRptId, 0, "Ldfibs", "Fibsacct1", UDSFilter, "", "Oracle", "Button");
                         ClientSearchwindow.GridControl.ShowLoadingPanel = true;
 
@@ -908,7 +908,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     if (Alphabet == "Refresh")
                     {
                         UDSFilter = string.Empty;
-                        mclient2.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mclient2_getClientlisttableCompleted);
+                        mclient2.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mclient2_getClientlisttableCompleted);
                         mclient2.getClientlisttableAsync(17, 0, "Ldfibs", "Fibsacct1", strArg, "", "Oracle", "Button");
                         ClientSearchwindow.GridControl.ShowLoadingPanel = true;
                     }
@@ -1006,7 +1006,7 @@ namespace FenraTo.DayToDay.General_Deductions
             ClientSearchwindow.ItemsSource = string.Empty;
         }
 
-        void mclient2_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        void mclient2_getClientlisttableCompleted(object sender, FenraTo.AddonProxy.getClientlisttableCompletedEventArgs e)
         {
             try
             {
@@ -1156,7 +1156,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
         }
 
-        void mClient_SearchCashCompanyMasterCompleted(object sender, SearchCashCompanyMasterCompletedEventArgs e)
+        void mClient_SearchCashCompanyMasterCompleted(object sender, FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs e)
         {
             mClient.SearchCashCompanyMasterCompleted -= mClient_SearchCashCompanyMasterCompleted;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out mListContainer))

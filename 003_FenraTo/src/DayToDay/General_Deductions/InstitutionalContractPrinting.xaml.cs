@@ -482,7 +482,7 @@ namespace FenraTo.DayToDay.General_Deductions {
         /// Runs once per request. What is done with the result depends on the output chosen when
         /// the handler runs.
         /// </summary>
-        void loContract_GetExContractprintCompleted(object sender, GetExContractprintCompletedEventArgs e) {
+        void loContract_GetExContractprintCompleted(object sender, FenraTo.ReportDataProxy.GetExContractprintCompletedEventArgs e) {
             try {
                 this.IsLoading = false;
                 loContract.GetExContractprintCompleted -= loContract_GetExContractprintCompleted;

@@ -545,7 +545,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     else
                         contain = "And Ldfibs.fibsacct like '" + buttonstate + "%' ";
 
-                    mAddon.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                    mAddon.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                     mAddon.getClientlisttableAsync(tableID, tmpbutton, "Ldfibs", "Fibsacct1", contain, string.Empty, "Oracle", "Button");
                     mClientSearch.GridControl.ShowLoadingPanel = true;
 
@@ -554,7 +554,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 {
                     if (buttonstate == "All")
                         contain = "";
-                    mAddon.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                    mAddon.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                     mAddon.getClientlisttableAsync(tableID, tmpbutton, "Ldfibs", "Fibsacct1", contain, string.Empty, "Button");
                     mClientSearch.GridControl.ShowLoadingPanel = true;
                 }
@@ -633,7 +633,7 @@ namespace FenraTo.DayToDay.General_Deductions
         }
         #endregion
 
-        void mClient_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        void mClient_getClientlisttableCompleted(object sender, FenraTo.AddonProxy.getClientlisttableCompletedEventArgs e)
         {
             try
             {
@@ -966,7 +966,7 @@ namespace FenraTo.DayToDay.General_Deductions
             if (mAddon != null)
             {
                 //UnWire Events
-                mAddon.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                mAddon.getClientlisttableCompleted -= new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                 mAddon.Abort();                
                 mAddon = null;
             }

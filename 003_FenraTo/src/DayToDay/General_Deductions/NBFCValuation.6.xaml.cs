@@ -263,9 +263,9 @@ namespace FenraTo.DayToDay.General_Deductions
         /// The search box is cleared before any result is used, so a failed call leaves it empty
         /// rather than showing stale rows.
         /// </summary>
-        private void objQuanevo_getCompanyListCompleted(object sender, getCompanyListCompletedEventArgs e)
+        private void objQuanevo_getCompanyListCompleted(object sender, FenraTo.QueryDataProxy.getCompanyListCompletedEventArgs e)
         {
-            objQuanevo.getCompanyListCompleted -= new EventHandler<getCompanyListCompletedEventArgs>(objQuanevo_getCompanyListCompleted);
+            objQuanevo.getCompanyListCompleted -= new EventHandler<FenraTo.QueryDataProxy.getCompanyListCompletedEventArgs>(objQuanevo_getCompanyListCompleted);
             base.IsLoading = false;
             if (mSearchBox != null)
             {

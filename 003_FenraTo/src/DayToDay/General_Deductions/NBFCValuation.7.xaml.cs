@@ -61,9 +61,9 @@ namespace FenraTo.DayToDay.General_Deductions
                 objQuanevo.Abort();
                 // The getClientListCompleted removal is harmless even if the handler already
                 // detached itself on completion; removing an absent handler does nothing.
-                objQuanevo.getCompanyListCompleted -= new EventHandler<getCompanyListCompletedEventArgs>(objQuanevo_getCompanyListCompleted);
+                objQuanevo.getCompanyListCompleted -= new EventHandler<FenraTo.QueryDataProxy.getCompanyListCompletedEventArgs>(objQuanevo_getCompanyListCompleted);
                 objQuanevo.getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
-                objQuanevo.getClientListCompleted -= new EventHandler<getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
+                objQuanevo.getClientListCompleted -= new EventHandler<FenraTo.QueryDataProxy.getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
                 objQuanevo = null;
             }
 
@@ -459,7 +459,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 // A fresh client is made for each lookup and its completion handler is attached
                 // just before the call, because the handler removes itself when it runs.
                 objQuanevo = ServiceFactory.CreateQuanevoDataClient();
-                objQuanevo.getClientListCompleted += new EventHandler<getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
+                objQuanevo.getClientListCompleted += new EventHandler<FenraTo.QueryDataProxy.getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
                 // The null user state sends the reply into the search-window branch of the
                 // completion handler.
                 objQuanevo.getClientListAsync(nAccountType, "FIBSACCT", sAuAccTotals, sAuFoAccTotals, string.Empty, string.Empty, string.Empty, string.Empty, string.Empty, 0, 0, 0, default(DateTime), null);
@@ -473,11 +473,11 @@ namespace FenraTo.DayToDay.General_Deductions
         /// </param>
         /// <param name="e">
         /// </param>
-        void objQuanevo_getClientListCompleted(object sender, getClientListCompletedEventArgs e)
+        void objQuanevo_getClientListCompleted(object sender, FenraTo.QueryDataProxy.getClientListCompletedEventArgs e)
         {
             // Detaches at once so this completion is handled a single time even if the client gets
             // reused.
-            objQuanevo.getClientListCompleted -= new EventHandler<getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
+            objQuanevo.getClientListCompleted -= new EventHandler<FenraTo.QueryDataProxy.getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
             try
             {
                 // The "LostFocus" state marks a lookup from typing in the scrip field; any other

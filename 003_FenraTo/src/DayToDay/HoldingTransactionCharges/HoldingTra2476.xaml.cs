@@ -1249,14 +1249,14 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
             mSearchBox.ItemsSource = null;
             mSearchBox.GridControl.ShowLoadingPanel = true;
             mClient = ServiceFactory.CreateSystemSupportClient();
-            mClient.getClientListCompleted += new EventHandler<getClientListCompletedEventArgs>(mClient_getClientListCompleted);
+            mClient.getClientListCompleted += new EventHandler<FenraTo.SystemSupportProxy.getClientListCompletedEventArgs>(mClient_getClientListCompleted);
             // The control name is passed as the async user state, and the completion handler
             // stores it in tcClientCode. SearchDone and Closed then use it to decide which GST box
             // gets the picked code.
             mClient.getClientListAsync((sender as MySearchEdit).Name);
             Searchrecord();
         }
-        void mClient_getClientListCompleted(object sender, getClientListCompletedEventArgs e)
+        void mClient_getClientListCompleted(object sender, FenraTo.SystemSupportProxy.getClientListCompletedEventArgs e)
         {
             mSearchBox.GridControl.ShowLoadingPanel = false;
             mClient.getClientListCompleted -= mClient_getClientListCompleted;
@@ -1665,12 +1665,12 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
             }
             IsLoading = true;
             loMainWebSrv = ServiceFactory.CreateMainReportsClient();
-            loMainWebSrv.getSettlementmasterCompleted += new EventHandler<getSettlementmasterCompletedEventArgs>(loWebSrv_getSettlementmasterCompleted);
+            loMainWebSrv.getSettlementmasterCompleted += new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(loWebSrv_getSettlementmasterCompleted);
             // The settlement master is always fetched for the transaction date, whatever option
             // type is active.
             loMainWebSrv.getSettlementmasterAsync(9, "", "", 0, dtpTranDate.DateTime);
         }
-        void loWebSrv_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        void loWebSrv_getSettlementmasterCompleted(object sender, FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
             loMainWebSrv.getSettlementmasterCompleted -= loWebSrv_getSettlementmasterCompleted;
             IsLoading = false;

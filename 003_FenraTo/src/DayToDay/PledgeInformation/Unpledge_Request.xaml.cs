@@ -327,7 +327,7 @@ namespace FenraTo.DayToDay.PledgeInformation
                         leBenDpdetails.ItemsSource = _mainlist;
                         IsLoading = true;
                         proxyday = ServiceFactory.CreateDayToDayClient();
-                        proxyday.GetPledgeDetailsCompleted += new EventHandler<GetPledgeDetailsCompletedEventArgs>(proxyday_GetPledgeDetailsCompleted);
+                        proxyday.GetPledgeDetailsCompleted += new EventHandler<FenraTo.DayToDayProxy.GetPledgeDetailsCompletedEventArgs>(proxyday_GetPledgeDetailsCompleted);
                         // The pledgee list is requested only after beneficiaries arrive, and only
                         // when at least one exists. The loads therefore run in a chain:
                         // beneficiaries, then pledgees, then (for creation) branches.
@@ -344,10 +344,10 @@ namespace FenraTo.DayToDay.PledgeInformation
         #endregion
 
         #region proxyday_GetPledgeDetailsCompleted
-        void proxyday_GetPledgeDetailsCompleted(object sender, GetPledgeDetailsCompletedEventArgs e)
+        void proxyday_GetPledgeDetailsCompleted(object sender, FenraTo.DayToDayProxy.GetPledgeDetailsCompletedEventArgs e)
         {
             IsLoading = false;
-            proxyday.GetPledgeDetailsCompleted -= new EventHandler<GetPledgeDetailsCompletedEventArgs>(proxyday_GetPledgeDetailsCompleted);
+            proxyday.GetPledgeDetailsCompleted -= new EventHandler<FenraTo.DayToDayProxy.GetPledgeDetailsCompletedEventArgs>(proxyday_GetPledgeDetailsCompleted);
             dtexec.Focus();
             // Serial number takes focus for response markup and deletion, because their execution
             // date is hidden.

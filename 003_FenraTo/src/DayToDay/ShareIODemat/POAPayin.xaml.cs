@@ -1742,7 +1742,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         {
             IsLoading = true;
             _MainReportProxy = ServiceFactory.CreateMainReportsClient();
-            _MainReportProxy.getSettlementmasterCompleted += new EventHandler<getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
+            _MainReportProxy.getSettlementmasterCompleted += new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
             _MainReportProxy.getSettlementmasterAsync(9, "brPowerofAtt1458", "", 0, TranDate, OptionName);
         }
 
@@ -1823,9 +1823,9 @@ namespace FenraTo.DayToDay.ShareIODemat
             }
         }
 
-        private void _MainReportProxy_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        private void _MainReportProxy_getSettlementmasterCompleted(object sender, FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
-            _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
+            _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
             IsLoading = false;
             lstStlemntMstr = new List<getSettlementMaster>();
             List<ListContainer> listItems = null;
@@ -2334,7 +2334,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             if (flag3)
             {
                 _MainReportProxy.Abort();
-                _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
+                _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
                 _MainReportProxy = null;
             }
             bool flag4 = _WindowRep != null;

@@ -107,7 +107,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 EndpointAddress endpoint = new EndpointAddress(app.Current_Url);
                 _AddonProxy.Endpoint.Address = endpoint;
             }
-            _AddonProxy.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+            _AddonProxy.GetRolesDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
             _AddonProxy.GetRolesDetailsAsync("POATOMARGINACTRANSFER", "", "", null);
         }
         void IsActive(bool Value)
@@ -476,7 +476,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 this.IsLoading = true;
                 
                 _MainReportProxy = ServiceFactory.CreateMainReportsClient();
-                _MainReportProxy.getSettlementmasterCompleted += new EventHandler<getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
+                _MainReportProxy.getSettlementmasterCompleted += new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
                 _MainReportProxy.getSettlementmasterAsync(9,"POAtoBen","",0, dtpTran.DateTime);
             }
             catch (Exception ex)
@@ -851,10 +851,10 @@ namespace FenraTo.DayToDay.ShareIODemat
 
         bool issavesetting = false;
         bool lOptionEnable = false;
-        void _AddonProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void _AddonProxy_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
 
-            _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+            _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
             if (e.Error != null)
                 MessageHelper.Show(e.Error);
             else if (e.Result != null && e.Result.Count > 0)
@@ -965,7 +965,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         if (_PrintOptionsSC.OutputIndex == 2)
                         {
                             _ReportDataProxy = ServiceFactory.CreateMyReportsClient();
-                            _ReportDataProxy.getDospoatobeninstructionCompleted += new EventHandler<getDospoatobeninstructionCompletedEventArgs>(_ReportDataProxy_getDospoatobeninstructionCompleted);
+                            _ReportDataProxy.getDospoatobeninstructionCompleted += new EventHandler<FenraTo.ReportDataProxy.getDospoatobeninstructionCompletedEventArgs>(_ReportDataProxy_getDospoatobeninstructionCompleted);
                             _ReportDataProxy.getDospoatobeninstructionAsync(e.ItemInfo.Name, dtpPOAHolding.DateTime, txtPOADPID.Text, Deposotory, dtpExec.DateTime,
                                                                     ((GetBenMasterSingle)(leBenDp.SelectedItem)).CBENDPCODE,
                                                                      _PrintOptionsSC.OutputIndex,
@@ -1064,9 +1064,9 @@ namespace FenraTo.DayToDay.ShareIODemat
             }
         }
 
-        void _ReportDataProxy_getDospoatobeninstructionCompleted(object sender, getDospoatobeninstructionCompletedEventArgs e)
+        void _ReportDataProxy_getDospoatobeninstructionCompleted(object sender, FenraTo.ReportDataProxy.getDospoatobeninstructionCompletedEventArgs e)
         {
-            _ReportDataProxy.getDospoatobeninstructionCompleted -= new EventHandler<getDospoatobeninstructionCompletedEventArgs>(_ReportDataProxy_getDospoatobeninstructionCompleted);
+            _ReportDataProxy.getDospoatobeninstructionCompleted -= new EventHandler<FenraTo.ReportDataProxy.getDospoatobeninstructionCompletedEventArgs>(_ReportDataProxy_getDospoatobeninstructionCompleted);
 
             this.IsLoading = false;
             myFlipper.StopTimer();
@@ -1295,9 +1295,9 @@ namespace FenraTo.DayToDay.ShareIODemat
             }
         }
 
-        void _MainReportProxy_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        void _MainReportProxy_getSettlementmasterCompleted(object sender, FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
-            _MainReportProxy.getSettlementmasterCompleted-=new EventHandler<getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
+            _MainReportProxy.getSettlementmasterCompleted-=new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
             this.IsLoading = false;
             try
             {
@@ -1814,19 +1814,19 @@ namespace FenraTo.DayToDay.ShareIODemat
             if (_AddonProxy != null)
             {
                 _AddonProxy.Abort();
-                _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+                _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
                 _AddonProxy = null;
             }
             if (_MainReportProxy != null)
             {
                 _MainReportProxy.Abort();
-                _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
+                _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
                 _MainReportProxy = null;
             }
             if (_ReportDataProxy != null)
             {
                 _ReportDataProxy.Abort();
-                _ReportDataProxy.getDospoatobeninstructionCompleted -= new EventHandler<getDospoatobeninstructionCompletedEventArgs>(_ReportDataProxy_getDospoatobeninstructionCompleted);
+                _ReportDataProxy.getDospoatobeninstructionCompleted -= new EventHandler<FenraTo.ReportDataProxy.getDospoatobeninstructionCompletedEventArgs>(_ReportDataProxy_getDospoatobeninstructionCompleted);
                 _ReportDataProxy = null;
             }
             gcSMS = null;

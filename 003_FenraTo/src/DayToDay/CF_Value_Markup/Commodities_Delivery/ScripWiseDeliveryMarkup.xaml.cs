@@ -78,9 +78,9 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
         #endregion
 
         #region Events
-        private void loWebSrv_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        private void loWebSrv_getClientlisttableCompleted(object sender, FenraTo.DayToDayProxy.getClientlisttableCompletedEventArgs e)
         {
-            loWebSrv.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
+            loWebSrv.getClientlisttableCompleted -= new EventHandler<FenraTo.DayToDayProxy.getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
             try
             {
                 IsLoading = false;
@@ -478,7 +478,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
                 string ls_Sel = "And SAUDA.exchcode (+)='" + SqlText(loSelectedCaltatra.EXCHCODE) + "'  and SAUDA.egroup (+)='" + SqlText(loSelectedCaltatra.GROUPCODE) + "'  and SAUDA.vallan (+) ='" + SqlText(loSelectedCaltatra.VALLAN) + "'";
                 string ls_Selfut = "And FOSAUDA.exchcode (+)='" + SqlText(loSelectedCaltatra.EXCHCODE) + "'  and FOSAUDA.egroup (+)='" + SqlText(loSelectedCaltatra.GROUPCODE) + "'  and FOSAUDA.vallan (+) ='" + SqlText(loSelectedCaltatra.VALLAN) + "'";
                 IsLoading = true;
-                loWebSrv.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
+                loWebSrv.getClientlisttableCompleted += new EventHandler<FenraTo.DayToDayProxy.getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
                 loWebSrv.getClientlisttableAsync(ls_Sel, ls_Selfut, 5, 6, "", "", "", "", "");
             }
         }
@@ -600,7 +600,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
             if (loWebSrv != null)
             {
                 loWebSrv.Abort();
-                loWebSrv.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
+                loWebSrv.getClientlisttableCompleted -= new EventHandler<FenraTo.DayToDayProxy.getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
                 loWebSrv.getNoDeliveryInformationCompleted -= new EventHandler<getNoDeliveryInformationCompletedEventArgs>(loWebSrv_getNoDeliveryInformationCompleted);
                 loWebSrv.GetXMLFileNameCompleted -= new EventHandler<GetXMLFileNameCompletedEventArgs>(loWebSrv_GetXMLFileNameCompleted);
             }
