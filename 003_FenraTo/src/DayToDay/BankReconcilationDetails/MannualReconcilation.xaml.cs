@@ -4,7 +4,7 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
 using TalteTra;
 using Model;
-using SolvoRa;
+using FenraTo;
 using FenraTo.AddonProxy;
 using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;

@@ -19,7 +19,7 @@ using System.Globalization;
 using System.ServiceModel;
 using FenraTo.LDErrorWriter;
 using FenraTo;
-using SolvoRa;
+using FenraTo;
 using FenraTo.AddonProxy;
 using FenraTo.MainReportProxy;
 using TalteTra;
