@@ -124,8 +124,8 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
             dtxtClearDate.EditValue = DateTime.ParseExact(DateTime.Now.ToString("dd/MM/yyyy"), "dd/MM/yyyy", new CultureInfo("en-GB"));
             // The year range sent to the server comes from the company's financial start and end
             // dates.
-            int iStartYear = Convert.ToDateTime(AldeRia.bll.CurrentCompany.FinStartdate).Year;
-            int iYear = Convert.ToDateTime(AldeRia.bll.CurrentCompany.FinEnddate).Year;
+            int iStartYear = Convert.ToDateTime(FenraTo.CurrentCompany.FinStartdate).Year;
+            int iYear = Convert.ToDateTime(FenraTo.CurrentCompany.FinEnddate).Year;
 
             // Resets the binding context with a fresh parameter object, which is sent unchanged to
             // the load call.
@@ -478,8 +478,8 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
         {
             if (e.Column.FieldName == "isSelected")
             {
-                DateTime dtFINStartDate = Convert.ToDateTime(AldeRia.bll.CurrentCompany.FinStartdate);
-                DateTime dtFINEndDate = Convert.ToDateTime(AldeRia.bll.CurrentCompany.FinEnddate);
+                DateTime dtFINStartDate = Convert.ToDateTime(FenraTo.CurrentCompany.FinStartdate);
+                DateTime dtFINEndDate = Convert.ToDateTime(FenraTo.CurrentCompany.FinEnddate);
 
                 DateTime dtEntryDate = DateTime.ParseExact(Helper.year4Dig(dtxtClearDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 if ((((dtEntryDate - dtFINStartDate).Days) < 0) && (((dtEntryDate - dtFINEndDate).Days) > 0))

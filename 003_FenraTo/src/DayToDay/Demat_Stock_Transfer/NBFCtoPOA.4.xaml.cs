@@ -85,13 +85,13 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 {
                     mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Trf. - NBFC Beneficiary to POA - Print Click", 1445);
                     sRepHdr = "NBFC to POA Details for the Financial Year : " + CurrentCompany.FinancialYear;
-                    lcStr = TalteTra.ExportToExcel.ExportDataGrid(gridnbfctopoa, "NBFCtoPOA", "NBFCtoPOA", sRepHdr, Core.CurrentCompany.Telnofen, string.Empty, string.Empty, AppResources.XLVersion);
+                    lcStr = TalteTra.ExportToExcel.ExportDataGrid(gridnbfctopoa, "NBFCtoPOA", "NBFCtoPOA", sRepHdr, FenraTo.CurrentCompany.Telnofen, string.Empty, string.Empty, AppResources.XLVersion);
                 }
                 else
                 {
                     mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Trf. - Beneficiary to Beneficiary Transfer - Print Click", 1417);
                     sRepHdr = "Beneficiary to Beneficiary Details for the Financial Year : " + CurrentCompany.FinancialYear;
-                    lcStr = TalteTra.ExportToExcel.ExportDataGrid(gridnbfctopoa, "BentoBen", "BentoBen", sRepHdr, Core.CurrentCompany.Telnofen, string.Empty, string.Empty, AppResources.XLVersion);
+                    lcStr = TalteTra.ExportToExcel.ExportDataGrid(gridnbfctopoa, "BentoBen", "BentoBen", sRepHdr, FenraTo.CurrentCompany.Telnofen, string.Empty, string.Empty, AppResources.XLVersion);
                 }
 
                 if (!string.IsNullOrWhiteSpace(lcStr))
@@ -325,7 +325,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                     }
 
                     IsLoading = true;
-                    _proxyday = FenraTo.Core.ServiceFactory.CreateDayToDayClient();
+                    _proxyday = FenraTo.ServiceFactory.CreateDayToDayClient();
                     if (FormType == "NBFC" || FormType == "brDematStock2889" || FormType == "brDematStock2893")
                     {
                         _proxyday.getNBFCtoPOAdetailsCompleted += new EventHandler<FenraTo.DayToDayProxy.getNBFCtoPOAdetailsCompletedEventArgs>(_proxyday_getNBFCtoPOAdetailsCompleted);
@@ -474,7 +474,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 else if (FormType == "brDematStock2889" || FormType == "brDematStock2893")
                 {
                     param.tcMachinIP = CurrentUser.MyIpAddress;
-                    param.tcEntryDoneAt = Core.CurrentUser.OleClass ? "Branch" : "H.O.";
+                    param.tcEntryDoneAt = FenraTo.CurrentUser.OleClass ? "Branch" : "H.O.";
                     param.tcToPledgeedpcode = (leBenSelctndetails.SelectedItem as GetBenMaster).CBENDPCODE;
                     param.tcToPledgeedpid = (leBenSelctndetails.SelectedItem as GetBenMaster).CBENDPID;
                     param.tnReversemarkup = cmbmultislctn.Text.Contains("Reverse Credit") ? 1 : 0;

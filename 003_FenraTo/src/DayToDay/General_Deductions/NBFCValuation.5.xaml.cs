@@ -197,7 +197,7 @@ namespace FenraTo.DayToDay.General_Deductions
             objQuanevo = ServiceFactory.CreateQuanevoDataClient();
             // A new client is created on every search. The completion handler is attached to that
             // client only.
-            objQuanevo.getSettlementDetailsCompleted += new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+            objQuanevo.getSettlementDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
             // The two searches differ in the date source and in the final argument, "Exch1" or
             // "Exch2".
             objQuanevo.getSettlementDetailsAsync(0, 9, string.Empty, string.Empty, 0, dtTransaction.DateTime, "","Exch1");
@@ -212,7 +212,7 @@ namespace FenraTo.DayToDay.General_Deductions
 
             IsLoading = true;
             objQuanevo = ServiceFactory.CreateQuanevoDataClient();
-            objQuanevo.getSettlementDetailsCompleted += new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+            objQuanevo.getSettlementDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
             objQuanevo.getSettlementDetailsAsync(0, 9, string.Empty, string.Empty, 0, dtxtTransactionDate.DateTime, "", "Exch2");
 
         }

@@ -31,12 +31,12 @@ namespace FenraTo.DayToDay.General_Deductions
         /// exchange combos, and any other state fills cboExchangeBooktype2. On a failed or empty
         /// result, only the matching combo is cleared.
         /// </summary>
-        private void objQuanevo_getSettlementDetailsCompleted(object sender, getSettlementDetailsCompletedEventArgs e)
+        private void objQuanevo_getSettlementDetailsCompleted(object sender, FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs e)
         {
             base.IsLoading = false;
             // The handler detaches itself first, so a later getSettlementDetails call does not
             // fire this method more than once. A caller must re-attach it before every request.
-            objQuanevo.getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+            objQuanevo.getSettlementDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
             try
             {
                 if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out _listSettlementEntity, false))

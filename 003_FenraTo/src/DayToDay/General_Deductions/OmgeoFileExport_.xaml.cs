@@ -334,7 +334,7 @@ namespace FenraTo.DayToDay.General_Deductions
             try
             {
                 objService = ServiceFactory.CreateQuanevoDataClient();
-                objService.getSettlementDetailsCompleted += new EventHandler<getSettlementDetailsCompletedEventArgs>(objService_getSettlementDetailsCompleted);
+                objService.getSettlementDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objService_getSettlementDetailsCompleted);
                 objService.getSettlementDetailsAsync(0, 9, "", "", 0, dtpTransactiondate.DateTime,"",null);
             }
             catch (Exception ex)
@@ -480,11 +480,11 @@ namespace FenraTo.DayToDay.General_Deductions
         /// <param name="sender"></param>
         /// <param name="e"></param>
         #region webservicecb
-        void objService_getSettlementDetailsCompleted(object sender, getSettlementDetailsCompletedEventArgs e)
+        void objService_getSettlementDetailsCompleted(object sender, FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs e)
         {
             try
             {
-                objService.getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objService_getSettlementDetailsCompleted);
+                objService.getSettlementDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objService_getSettlementDetailsCompleted);
                 List<getSettlementMaster> temp = new List<getSettlementMaster>();
                 if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out _Settle))
                 {
@@ -622,7 +622,7 @@ namespace FenraTo.DayToDay.General_Deductions
 
             if (objService != null)
             {
-                objService.getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objService_getSettlementDetailsCompleted);
+                objService.getSettlementDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objService_getSettlementDetailsCompleted);
                 objService.Abort();
                 objService = null;
             }
