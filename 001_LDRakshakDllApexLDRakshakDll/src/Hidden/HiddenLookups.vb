@@ -1,8 +1,10 @@
 ' STAND-IN. Hidden strings that the code reaches by number or by scrambled constant name rather than
 ' through the Support helpers: the coLic/coTable constants and their decrypt/GetEnvObjects reader
 ' (RkDataConnect.4), the language lookups (ClientExchangeBill, TransactionRegister) and the constants
-' of the Commons module (RkDataConnect.7). The tables behind them are not part of the source: every
-' member throws NotSupportedException. Nothing is decoded and no text stands in their place.
+' of the Commons module (RkDataConnect.7), and the ciphers whose keys are not in the source
+' (ClsEncrDecr, LDRakshakBase.ClsSecurity and its ENC_KEY). The tables and keys behind them are not
+' part of the source: every member throws NotSupportedException. Nothing is decoded and no text
+' stands in their place.
 
 Friend Module HiddenLookups
 
@@ -68,6 +70,12 @@ Friend Module HiddenLookups
         Throw Missing("decrypt")
     End Function
 
+    ''' <summary>The same hidden decrypt, called on the text with its key (clsPureDebit).</summary>
+    <System.Runtime.CompilerServices.Extension()>
+    Friend Function decrypt(ByVal Text As String, ByVal Key As String) As String
+        Throw Missing("decrypt")
+    End Function
+
     Friend Function GetEnvObjects(ByVal ParamArray args As Object()) As Object
         Throw Missing("GetEnvObjects")
     End Function
@@ -83,11 +91,51 @@ Friend Module HiddenLookups
         Throw Missing("LanguageLookupList")
     End Function
 
+    Friend ReadOnly Property PipeConstant As Object
+        Get
+            Throw Missing("PipeConstant")
+        End Get
+    End Property
+
+    Friend Function GetLanguageTypeCharArray(ByVal key As Object) As Char()
+        Throw Missing("GetLanguageTypeCharArray")
+    End Function
+
     Friend Function GetErrorStringFromLanguageConstantsClass(ByVal id As Integer) As String
         Throw Missing("GetErrorStringFromLanguageConstantsClass")
     End Function
 
 End Module
+
+Friend NotInheritable Class ClsEncrDecr
+    Private Sub New()
+    End Sub
+
+    Friend Shared Function DecryptDirect(ByVal ParamArray args As Object()) As String
+        Throw Support.HiddenTable.NotInSource("ClsEncrDecr.DecryptDirect")
+    End Function
+End Class
+
+Namespace LDRakshakBase
+
+    Friend NotInheritable Class ClsSecurity
+        Private Sub New()
+        End Sub
+
+        Friend Shared Function Decrypt(ByVal ParamArray args As Object()) As String
+            Throw Support.HiddenTable.NotInSource("LDRakshakBase.ClsSecurity.Decrypt")
+        End Function
+    End Class
+
+    Friend Module Keys
+        Friend ReadOnly Property ENC_KEY As String
+            Get
+                Throw Support.HiddenTable.NotInSource("LDRakshakBase.ENC_KEY")
+            End Get
+        End Property
+    End Module
+
+End Namespace
 
 Namespace Commons
 

@@ -17,14 +17,12 @@ using FenraTo.UtilityServiceProxy;
 using System.Windows.Input;
 using DevExpress.Xpf.Grid;
 using System.Data.OleDb;
-using SharpZipLib.Zip;
-using RBL.Collections;
+using ICSharpCode.SharpZipLib.Zip;
 using System.Data.SqlClient;
 using DevExpress.Export;
 using DevExpress.XtraPrinting;
 using System.Diagnostics;
 using Microsoft.VisualBasic.FileIO;
-using LDData;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Editors;
 using System.Windows.Input.StylusPlugIns;
@@ -38,7 +36,7 @@ namespace FenraTo.Import
     /// <summary>
     /// ImportHairCut :UserControl
     /// </summary>
-    public partial class ImportHairCut : BaseControl, IComponentConnector
+    public partial class ImportHairCut : BaseControl
     {
         ImportServiceClient loWebSrv = null;
         DayToDayServiceClient loData = null;

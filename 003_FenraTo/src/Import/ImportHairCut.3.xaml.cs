@@ -9,11 +9,10 @@ using System.Windows.Data;
 using System.Windows.Documents;
 using System.Windows.Shapes;
 using AppControls;
-using LD.Model;
+using Model;
 using DevExpress.Xpf.Editors;
 using FenraTo.Import;
 using FenraTo.ImportProxy;
-using LDMain.StaticLookupBind;
 using System.IO;
 using FenraTo;
 using System.ServiceModel;
@@ -27,27 +26,20 @@ using System.Xml.Linq;
 using System.Windows.Media.Animation;
 using System.Globalization;
 using DevExpress.Xpf.Controls;
-using ServerSerialization;
-using AppProtection;
 using System.Windows.Media.Effects;
 using System.Runtime.ExceptionServices;
 using MC = AppControls.MessageHelper; 
 using DevExpress.Mvvm.UI.Interactivity;
 using Application = System.Windows.Application;
 using MessageBoxImage = AppControls.MessageBoxImage;
-using MessageBoxButton = AppControls.MessageBoxButton;
-using MessageBox = AppControls.MessageBox;
 
 
-using LDAddon.utility.Reversepayment;
-using LD.bll.Reversepayment;
 
 using CheckBox = DevExpress.Xpf.Editors.CheckEdit;
 using TextBox = DevExpress.Xpf.Editors.TextEdit;
 using Label = System.Windows.Controls.Label;
 using Binding = System.Windows.Data.Binding;
 using FenraTo.MainReportProxy;
-using LDAddon.Utilities;
 using FenraTo.AddonProxy;
 using FenraTo.UtilityServiceProxy;
 
@@ -349,7 +341,7 @@ namespace FenraTo.Import
                 lyoutTop.Orientation = System.Windows.Controls.Orientation.Horizontal;
                 lyoutTop.Width = Double.NaN;
                 IsLoading = true;
-                loWebSrv.getFirmMasterCompleted += new EventHandler<getFirmMasterCompletedEventArgs>(loWebSrv_getFirmMasterCompleted);
+                loWebSrv.getFirmMasterCompleted += new EventHandler<FenraTo.ImportProxy.getFirmMasterCompletedEventArgs>(loWebSrv_getFirmMasterCompleted);
                 loWebSrv.getFirmMasterAsync();
             }
             else if (OptionName == "brps03gen1614" || OptionName == "brps03gen1616")
@@ -407,7 +399,7 @@ namespace FenraTo.Import
 
                                 // The list is serialized first and then compressed, and the
                                 // compressed bytes are what get uploaded.
-                                byte[] xmlSerialized = Client.Serialize(_RevPayvalid);
+                                byte[] xmlSerialized = Serialization.Client.Serialize(_RevPayvalid);
                                 byte[] compressedByteArray = DeCompressor.GetCompressedByteArray(xmlSerialized);
 
                                 objUploader = new Uploader(lcxmlReversalPayfile, compressedByteArray);

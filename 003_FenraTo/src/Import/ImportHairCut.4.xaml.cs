@@ -6,14 +6,13 @@ using System.Windows.Input;
 using System.IO;
 using System.Runtime.Remoting;
 using System.Runtime.Remoting.Messaging;
-using LD.Model;
+using Model;
 using System.Reflection;
 using DevExpress.Xpf.PrintingRoot;
 using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Ribbon;
 using System.Globalization;
 using DevExpress.Office.Internal;
-using FenraTo.WPFHelpers;
 using System.Diagnostics;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Editors;
@@ -549,10 +548,10 @@ namespace FenraTo.Import
         {
             try
             {
-                // Only forwarded when something has subscribed to nfq.
-                if (nfq != null)
+                // Only forwarded when something has subscribed to UploadedSuccessfully.
+                if (UploadedSuccessfully != null)
                 {
-                    nfq(sender, e);
+                    UploadedSuccessfully(sender, e);
                 }
             }
             catch (Exception Ex)

@@ -10,21 +10,13 @@
  using FenraTo.ImportProxy;
  using Model;
  using FenraTo.QueryDataProxy;
- using LDAddon.Reports.Spice;
  using FenraTo.AddonProxy;
  using System.IO.Compression;
  using System.IO;
- using SharpZipLib.Zip;
+ using ICSharpCode.SharpZipLib.Zip;
  using AppControls;
- using LDMain.BackOfficeProxy;
- using LDAddon.Reports;
- using SolvoRa.Reports;
- using LDAddon.Reports.Pay_Out;
  using FenraTo.LDErrorWriter;
  using DevExpress.Xpf.Grid;
- using LDMain.FODataProxy;
- using LDAddon.Reports.CDMS;
- using LDAddon.Reports.TradeExec;
  using DevExpress.Xpf.Editors;
  using DevExpress.Xpf.Editors.Validation.Native;
  using System.Globalization;
@@ -50,7 +42,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -74,7 +66,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -96,7 +88,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -118,7 +110,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -144,7 +136,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -167,7 +159,7 @@ namespace FenraTo.Import
             }
             catch (Exception exception)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exception.Message, exception.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -194,7 +186,7 @@ namespace FenraTo.Import
                     string lcGroupCode = loRow.GROUPCODE == "NN" ? "NA" : "NX";
 
                     objQuanevo = ServiceFactory.CreateQuanevoDataClient();
-                    objQuanevo.getSettlementDetailsCompleted += new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+                    objQuanevo.getSettlementDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
                     objQuanevo.getSettlementDetailsAsync(0, 5, loRow.EXCHCODE, lcGroupCode, loRow.VALLAN, dtxtTransactionDate.DateTime, "", "PopUpClose");
                 }
             }
@@ -351,7 +343,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 mSearchBox.GridControl.ShowLoadingPanel = false;
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -371,7 +363,7 @@ namespace FenraTo.Import
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -411,9 +403,9 @@ namespace FenraTo.Import
             }
         }
 
-        private void mAddonProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        private void mAddonProxy_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            mAddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
+            mAddonProxy.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
             if (e.Error != null)
                 MessageHelper.Show(e.Error);
             else if ((e.Result != null) && (e.Result.Count > 0))
@@ -523,7 +515,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace,System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace,System.Reflection.MethodBase.GetCurrentMethod().Name);
                 cTxtDivDrAcc.IsEnabled = true;
             }
             
@@ -598,7 +590,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 EnableDisable(true);
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -617,7 +609,7 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 EnableDisable(true);
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
 

@@ -9,35 +9,25 @@ using System.Windows.Shapes;
 using System.Linq;
 using System.Data;
 using System.Windows.Markup;
-using SmartXFileDialog;
 using System.IO;
 using FenraTo.ImportProxy;
 using AppControls;
-using MassUplodCSharp;
 using Microsoft.VisualBasic;
 using Model;
 using FenraTo.AddonProxy;
 using TalteTra;
 using FenraTo.Common;
-using LDMain.AlertForms;
 using FenraTo.DayToDayProxy;
-using LDAddon.bll;
-using TreeBLL;
-using FileHandling;
-using DeCom;
 using DevExpress.Xpf.Editors;
 using Microsoft.CSharp;
-using SolvoRa.Report;
 using FenraTo.QueryDataProxy;
 using ICSharpCode.SharpZipLib.Zip;
 using FenraTo.MainReportProxy;
-using SolvoRa.Report.WPFReportViewer;
 using DevExpress.Xpf.Grid;
 using FenraTo.SystemSupport.TransactionUpload;
 using DevExpress.Xpf.Ribbon;
 using Microsoft.Win32;
 using FenraTo.UtilityServiceProxy;
-using LDMain.PreviousSettlement.TransactionUpload;
 using DevExpress.Xpf.Grid.Native;
 
 namespace FenraTo.Import
@@ -274,7 +264,7 @@ namespace FenraTo.Import
         private string SetTabHeader(string lcHeader)
         {
             if (TabControl != null && TabControl.Items.Count > 0)
-                ((DXTabItem)TabControl.Items[0]).Header = lcHeader;
+                ((DevExpress.Xpf.Core.DXTabItem)TabControl.Items[0]).Header = lcHeader;
             return lcHeader;
         }
         #endregion Private Methods
@@ -548,7 +538,7 @@ namespace FenraTo.Import
             UploadVar = null;
             UploadVar2 = null;
             app = null;
-            nfq = null;
+            UploadedSuccessfully = null;
             objAutoTrade = null;
             #endregion Declarations
 

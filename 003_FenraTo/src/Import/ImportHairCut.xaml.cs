@@ -4,15 +4,8 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.LayoutControl;
-using LD.Model;
-using LD.Service;
-using SolvoRa.Common;
-using SolvoRa.LDBusinessLogic;
-using SolvoRa.Service;
-using LDMain.Admin;
-using LDMain.Branch;
-using LDMain.ImportSC;
-using LDMain.Reports;
+using Model;
+using FenraTo.Common;
 using Microsoft.Win32;
 using System;
 using System.Collections.Generic;
@@ -33,7 +26,7 @@ namespace FenraTo.Import
         /// The search box is created with each screen instance, but the uploader stays null until
         /// assigned, so any use before then must check it.
         /// </summary>
-        SearchBox objConfolder = new SearchBox(); Uploader objUploader;
+        SearchBox objConfolder = new SearchBox(); Uploader objUploader; SearchBox generateCol;
         /// <summary>
         /// This stays null until a filtered list is assigned.
         /// </summary>

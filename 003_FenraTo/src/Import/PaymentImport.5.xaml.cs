@@ -20,14 +20,11 @@ using DevExpress.Xpf.Ribbon;
 using System.Windows.Documents;
 using FenraTo.ImportProxy;
 using DevExpress.Utils;
-using Model.ForSerialize;
 using System.IO;
 using DevExpress.Xpf.Docking;
-using ProtoBuf;
 using DevExpress.Xpf.TreeListControlGroup;
 using DevExpress.Xpf.Layout.Core;
 using DevExpress.Xpf.RichEdit;
-using LDMain.BTIntegrationProxy;
 using DevExpress.Xpf.Charts.Native;
 using DevExpress.XtraRichEdit;
 using FenraTo.UtilityServiceProxy;
@@ -38,7 +35,6 @@ using DevExpress.XtraRichEdit.API.Native;
 using DevExpress.Xpf.RichEdit.Export;
 using FenraTo.LDErrorWriter;
 using System.Windows.Controls.Primitives;
-using LDMain.DSCWS;
 using DevExpress.Xpf.PdfViewer;
 using System.Management;
 using System.Security.Cryptography;
@@ -519,16 +515,16 @@ namespace FenraTo.Import
                                 {
                                     ErrorWindow.Result loRes;
                                     loRes = MessageHelper.Show(OptionName + " Voucher Entry Updated", "Save Data");
-                                    // nhr is raised only after the first button is pressed, and
+                                    // importSaved is raised only after the first button is pressed, and
                                     // only when sebiflag or IntraDayflag is set. isPaymentSave is
                                     // set whatever the answer.
                                     if (loRes == ErrorWindow.Result.Btn1)
                                     {
-                                        if (nhr != null)
+                                        if (importSaved != null)
                                         {
                                             if (nError == 0)
                                                 if (sebiflag || IntraDayflag)
-                                                    nhr(this, new EventArgs());
+                                                    importSaved(this, new EventArgs());
                                         }
                                     }
                                     isPaymentSave = true;

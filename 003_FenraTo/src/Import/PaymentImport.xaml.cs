@@ -3,12 +3,8 @@ using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Printing;
-using LD.DataManager.DataUtils;
-using LDAddon;
-using LDMain.ACInstServices;
 using FenraTo.MasterProxy;
 using FenraTo.SystemSupportProxy;
-using LDPageControlHelper;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -18,7 +14,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.ServiceModel;
 using System.IO.Compression;
-using LDMain.Converter;
 using System.Management;
 using DevExpress.Xpf.Printing.Native;
 using Microsoft.Win32;
@@ -42,33 +37,6 @@ namespace FenraTo.Import
         /// Assigned with the name of the event that is raised once a save completes.
         /// </summary>
         public event EventHandler _objautoreceiptebtries;
-
-        #endregion
-
-        #region Layout Elements
-
-        internal DevExpress.Xpf.LayoutControl.LayoutControl layOutMain;
-        internal DevExpress.Xpf.LayoutControl.LayoutGroup mainGroupBox;
-        internal DevExpress.Xpf.LayoutControl.LayoutGroup lyGrpTiles;
-        internal AppControls.MyCrocine ntxtTotalVouchers;
-        internal AppControls.MyCrocine ntxtCorrectVouchers;
-        internal AppControls.MyCrocine ntxtVouchersPer;
-        internal AppControls.MyCrocine ntxtVoucherDr;
-        internal AppControls.MyCrocine ntxtVoucherCr;
-        internal AppControls.ActionControl navCrud;
-        internal DevExpress.Xpf.LayoutControl.LayoutGroup laySign;
-        internal DevExpress.Xpf.Grid.GridControl grdSign;
-        internal DevExpress.Xpf.Grid.GridColumn gridColumn22;
-        internal DevExpress.Xpf.Grid.GridColumn gridColumn23;
-        internal DevExpress.Xpf.Grid.GridColumn gridColumn17;
-        internal DevExpress.Xpf.Grid.GridColumn gridColumn24;
-        internal DevExpress.Xpf.Core.DXTabControl TabPayImportHeader;
-        internal DevExpress.Xpf.Core.DXTabItem tbiPayImportI;
-        internal DevExpress.Xpf.Grid.GridControl grdPaymentImport;
-        internal AppControls.EvraNex grvwPaymentImport;
-        internal DevExpress.Xpf.Core.DXTabItem tbiPayImportII;
-        internal DevExpress.Xpf.Grid.GridControl grdErrorImport;
-        internal AppControls.EvraNex vwErrorImport;
 
         #endregion
 

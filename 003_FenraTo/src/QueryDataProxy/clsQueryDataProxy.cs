@@ -2,191 +2,20 @@ using System.Collections.Generic;
 
 namespace FenraTo.QueryDataProxy
 {
-    /// <summary>
-    /// Event data for the completed getStockAcrossBeneficiary query. Result reads slot 0 whatever
-    /// Error and Cancelled say, so handlers check those two first.
-    /// </summary>
-    public class getStockAcrossBeneficiaryCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs
-    {
-        /// <summary>
-        /// Raw output array of the completed call. Each property maps one fixed index of it, so the
-        /// order in which the values are placed in the array must match these indexes.
-        /// </summary>
-        private object[] results;
-        public Model.clsZipFile Result
-        {
-            get
-            {
-                // Values are read by position, and slot 0 is the zip file. The cast runs on every
-                // read, not in the constructor. A null array therefore throws
-                // NullReferenceException, an empty array throws IndexOutOfRangeException, and a
-                // value of another type throws InvalidCastException, each only when Result is
-                // first touched.
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
 
-        /// <summary>
-        /// error, cancelled and userState are passed to AsyncCompletedEventArgs. This lets a
-        /// handler tell a failed or cancelled call from a finished one, and match the event to the
-        /// call that started it through UserState.
-        /// </summary>
-        public getStockAcrossBeneficiaryCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) :
-                base(error, cancelled, userState)
-        {
-            // The array is kept by reference, not copied. Changes made to it after construction
-            // show through Result.
-            this.results = results;
-        }
-    }
 
-    /// <summary>
-    /// Event data for the completed getBeneficiaryPOADosFile query. Only slot 0 is read. A longer
-    /// array is accepted and the rest ignored.
-    /// </summary>
-    public class getBeneficiaryPOADosFileCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs
-    {
-        private object[] results;
-        public Model.clsZipFile Result
-        {
-            get
-            {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-
-        public getBeneficiaryPOADosFileCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) :
-                base(error, cancelled, userState)
-        {
-            this.results = results;
-        }
-    }
-
-    /// <summary>
-    /// Event data for the completed getClientAccFilter query. Only slot 0 is read, as a zip file.
-    /// </summary>
-    public class getClientAccFilterCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs
-    {
-        private object[] results;
-
-        public Model.clsZipFile Result
-        {
-            get
-            {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-
-        public getClientAccFilterCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) :
-                base(error, cancelled, userState)
-        {
-            this.results = results;
-        }
-    }
 
     #region ClientControlDetails
 
-    /// <summary>
-    /// Event data for the completed ClientControlDetails query. Only slot 0 is read, as a zip file.
-    /// </summary>
-    public class ClientControlDetailsCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs
-    {
-        private object[] results;
-        public Model.clsZipFile Result
-        {
-            get
-            {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-
-        public ClientControlDetailsCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) :
-                base(error, cancelled, userState)
-        {
-            this.results = results;
-        }
-    }
     #endregion
-
     #region ClientControlExchPref
 
-    public class ClientControlExchPrefCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs
-    {
-        private object[] results;
-        public Model.clsZipFile Result
-        {
-            get
-            {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-
-        }
-
-        public ClientControlExchPrefCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) :
-                base(error, cancelled, userState)
-        {
-            this.results = results;
-        }
-    }
     #endregion
-
     #region ClientControl
 
-    /// <summary>
-    /// Event data for the completed ClientControl query. Slot 0 is the zip file and slot 1 is
-    /// p_OutputType.
-    /// </summary>
-    public class ClientControlCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs
-    {
-        private object[] results;
-
-        public Model.clsZipFile Result
-        {
-            get
-            {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-        }
-        public string p_OutputType
-        {
-            get
-            {
-                // p_OutputType is slot 1, read as a string. Handlers that read it need the array
-                // to hold at least two entries.
-                return ((string)(this.results[1]));
-            }
-        }
-        public ClientControlCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) :
-                base(error, cancelled, userState)
-        {
-            this.results = results;
-        }
-    }
     #endregion
-
     #region Clientcontrolbreakup
 
-    /// <summary>
-    /// Event data for the completed Clientcontrolbreakup query. Only slot 0 is read.
-    /// </summary>
-    public class ClientcontrolbreakupCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs
-    {
-        private object[] results;
-        public Model.clsZipFile Result
-        {
-            get
-            {
-                return ((Model.clsZipFile)(this.results[0]));
-            }
-
-        }
-
-        public ClientcontrolbreakupCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) :
-                base(error, cancelled, userState)
-        {
-            this.results = results;
-        }
-    }
     #endregion
 
     #region GetDosClientControl

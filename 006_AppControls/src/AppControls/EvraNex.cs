@@ -17,6 +17,7 @@ namespace AppControls
     using System.Xml;
 
     using Microsoft.Win32;
+    using SaveFileDialog = Microsoft.Win32.SaveFileDialog;
     using DevExpress.Utils;
     using DevExpress.Xpf.Bars;
     using DevExpress.Xpf.Core;
@@ -31,7 +32,7 @@ namespace AppControls
     using DevExpress.Xpf.Printing;
 
     using Model;
-    using MethodExtensions;
+    using AppControls;
 
     public class EvraNex : TableView, IDisposable
     {
@@ -1033,7 +1034,7 @@ namespace AppControls
             string HeaderTitle = string.Empty;
             if (ParentBaseControl != null)
             {
-                string _strTitle = ParentBaseControl.TitleLabel.GetTitle();
+                string _strTitle = ParentBaseControl.Title;
                 // The parent's TitleHint is changed in place here to remove " | ", so the change
                 // is visible after the export too.
                 if (ParentBaseControl.TitleHint.Contains(" | "))

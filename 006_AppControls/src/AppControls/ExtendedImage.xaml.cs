@@ -35,7 +35,7 @@ namespace AppControls
         public Image imageCopy;
         public PopupBase mPopBase;
         Point mPos;
-        public MyImageViewer ImgView;
+        public MyZoom ImgView;
         BitmapSource mBitmapSource;
         MyZoom mImageZoom;
         System.Windows.Controls.Grid toolbar;
@@ -634,7 +634,7 @@ namespace AppControls
                     mBitmapSource.PixelWidth != 0)
                 {
                     mImageZoom = new MyZoom();
-                    mImageZoom.imgControl.Source = image.Source;
+                    mImageZoom.imgZoom.Source = image.Source;
 
                     // Opens modally, so the caller waits here until the viewer window is closed.
                     mImageZoom.Height = 600;
@@ -675,7 +675,7 @@ namespace AppControls
 
             if (mImageZoom != null)
             {
-                mImageZoom.imgControl.Source = null;
+                mImageZoom.imgZoom.Source = null;
                 mImageZoom.Dispose();
             }
             mImageZoom = null;

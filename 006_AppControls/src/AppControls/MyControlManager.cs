@@ -1,12 +1,12 @@
-using Cheetah.Client.ShellControl;
-using Cheetah.Client.XtraForms;
+using AppControls;
+using AppControls;
 using DevExpress.Xpf.Core.Native;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
-using LD.Model;
+using Model;
 using System;
 using System.Linq;
 using System.Windows;

@@ -7,7 +7,7 @@ using System.Collections.Generic;
 using System.Collections.ObjectModel;
 using System.Windows.Data;
 using System.IO;
-using Utility;
+using AppControls;
 using AppControls;
 using DevExpress.Xpf.LayoutControl;
 using System.ComponentModel;
@@ -24,6 +24,24 @@ namespace AppControls
     public static class MyExtendedMethods
     //==================================
     {
+        /// <summary>
+        /// True at design time. MyControlManager and MyValidationPanel call it; the source held no
+        /// body for it.
+        /// </summary>
+        public static bool IsInDesignTool(this FrameworkElement vElement)
+        {
+            return DesignerProperties.GetIsInDesignMode(vElement);
+        }
+
+        /// <summary>
+        /// Fills the combo with the values of the enum TEnum, as TValue items. MyStyleSettings calls
+        /// it for its enum combos; the source held no body for it.
+        /// </summary>
+        public static void SetupComboBoxEnumItemSource<TEnum, TValue>(this ComboBoxEdit vComboBoxEdit)
+        {
+            vComboBoxEdit.ItemsSource = Enum.GetValues(typeof(TEnum)).Cast<TValue>().ToList();
+        }
+
         /// <summary>
         /// Two-way by default, so edits made in the control are written back to the named property
         /// on vSource as well as shown from it.
@@ -293,7 +311,7 @@ namespace AppControls
         /// <returns>The first child item that matches the submitted type parameter. 
         /// If not matching item can be found, 
         /// null is returned.</returns>
-        public static T FindChild<T>(DependencyObject parent, string childName)
+        public static T FindChild<T>(this DependencyObject parent, string childName)
            where T : DependencyObject
         {
             // Confirm parent is valid. 

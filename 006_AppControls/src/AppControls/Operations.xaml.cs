@@ -1266,6 +1266,12 @@ namespace AppControls
 		/// <summary>
 		/// Executes "Link" button.
 		/// </summary>
+		/// <summary>
+		/// MyKeyBoardManager sends Alt+Q here; Operations has no exit action, so the key is reported as
+		/// not handled. Written from that caller.
+		/// </summary>
+		public bool ExecuteExit() { return false; }
+
 		public bool ExecuteLink()
 		{
 			bool Result = false;
@@ -1763,7 +1769,7 @@ namespace AppControls
 		{
 			ButtonSettings temp = (ButtonSettings)((Button)sender).DataContext;
 			if (!temp.IsEnabled)
-				temp.ImageSource();
+				temp.GetImageSource();
 		}
 
 		private void Button_MouseEnter(object sender, MouseEventArgs e)

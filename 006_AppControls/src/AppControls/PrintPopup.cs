@@ -1,6 +1,6 @@
 using DevExpress.Xpf.LayoutControl;
-using LD.Labels.Common;
-using LD.UtilityTools;
+using FenraTo.Common;
+using AppControls;
 using System;
 using System.CodeDom.Compiler;
 using System.Collections;
@@ -15,7 +15,7 @@ using System.Windows.Media.Animation;
 
 namespace AppControls
 {
-    public partial class PrintPopup : Common.BaseDXWindow, IComponentConnector
+    public partial class PrintPopup : BaseDXWindow, IComponentConnector
     {
         #region "Event"
 

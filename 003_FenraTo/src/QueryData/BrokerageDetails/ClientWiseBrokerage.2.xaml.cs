@@ -7,39 +7,23 @@ using System.ServiceModel;
 using System.Globalization;
 using AppControls;
 using FenraTo;
-using LDMain.LDUserControl;
 using Model;
-using Model.AdminReportModal;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using TalteTra;
 using FenraTo.AddonProxy;
-using LD.ReportHelpers;
-using FenraTo.QueryData.PrintFiles;
-using TalteTra.Permissions;
 using FenraTo.CustomControl;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Core;
 using System.IO;
-using LDMain.DuplexModule;
 using DevExpress.XtraReports.UI;
-using LDMain.XtraReportDesign.Reports;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraReports.Design;
 using DevExpress.XtraReports.UserDesigner;
-using LD.ReportsHtmlBuild;
 using DevExpress.Xpf.Grid;
-using LDMain.LDControl.ExportOption;
-using TalteTra.ExportHelpers;
-using LDMain.EmailFeature;
 using FenraTo.Common;
-using LDUtilities.ClassData.Chat;
-using TalteTra.ApplicationHeader;
-using LDMain.QuickFilter;
 using System.Printing;
-using LDMain.Settings;
-using EncryptionAlgo;
 namespace FenraTo.QueryData.BrokerageDetails
 {
     /// <summary>
@@ -212,7 +196,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                     IsLoading = true;
                     grConClientBrokData.ItemsSource = null;
                     loWebSrv = ServiceFactory.CreateQuanevoDataClient();
-                    loWebSrv.getBrokerageCompleted += new EventHandler<getBrokerageCompletedEventArgs>(loWebSrv_getBrokerageCompleted);
+                    loWebSrv.getBrokerageCompleted += new EventHandler<FenraTo.QueryDataProxy.getBrokerageCompletedEventArgs>(loWebSrv_getBrokerageCompleted);
                     loWebSrv.getBrokerageAsync(tnEntireExchange, lcExchangeFilter, tnEntirebooktype, lcBooktypeFilter, tnStartsettlement, tnEndSettlement,
                           ldFromDt, ldToDt, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, CurrentCompany.BackEnd, tcDbfalias, lcUdsSelection, tcSubString,
                           cbcTransactionType.Text, lnEntireZone, lcZoneFilter, lnEntireRegion, lcRegionFilter, lnEntireBranch, lcBranchFilter, lcFirmFilter,
@@ -515,7 +499,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                     {
                         IsLoading = true;
                         grConClientBrokData.ItemsSource = null;
-                        loWebSrv.getBrokerageCompleted += new EventHandler<getBrokerageCompletedEventArgs>(loWebSrv_getBrokerageCompleted);
+                        loWebSrv.getBrokerageCompleted += new EventHandler<FenraTo.QueryDataProxy.getBrokerageCompletedEventArgs>(loWebSrv_getBrokerageCompleted);
                         loWebSrv.getBrokerageAsync(tnEntireExchange, lcExchangeFilter, tnEntirebooktype, lcBooktypeFilter, tnStartsettlement, tnEndSettlement,
                             ldFromDt, ldToDt, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, CurrentCompany.BackEnd, tcDbfalias, lcUdsSelection, tcSubString,
                             cbcTransactionType.Text, lnEntireZone, lcZoneFilter, lnEntireRegion, lcRegionFilter, lnEntireBranch, lcBranchFilter, lcFirmFilter,

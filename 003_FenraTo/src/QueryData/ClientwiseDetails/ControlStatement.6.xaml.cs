@@ -11,7 +11,6 @@ using System.Windows.Input;
 using System.Windows.Media.Animation;
 using System.IO.Compression;
 using FenraTo.QueryDataProxy;
-using FenraTo.LDUtilities;
 using FenraTo.ReportDataProxy;
 using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports;
 using Model;
@@ -32,9 +31,6 @@ using DevExpress.Utils;
 
 using System.ComponentModel;
 
-using CoreBusLayer;
-using Model.Reporting;
-using AldeRia.bll;
 using DevExpress.Data;
 using MainReportProxy = FenraTo.MainReportProxy;
 using DevExpress.Xpf.NavBar;
@@ -279,10 +275,10 @@ namespace FenraTo.QueryData.ClientwiseDetails
             if (mDos != null)
             {
                 mDos.Abort();
-                mDos.GetDosClientControlCompleted -= new EventHandler<GetDosClientControlCompletedEventArgs>(mDos_GetDosClientControlCompleted);
+                mDos.GetDosClientControlCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetDosClientControlCompletedEventArgs>(mDos_GetDosClientControlCompleted);
                 // Both completion handlers are removed because mDos may have been wired for either
                 // the screen load or the print path.
-                mDos.GetDosClientControlCompleted -= new EventHandler<GetDosClientControlCompletedEventArgs>(mdosPrint_GetDosClientControlCompleted);
+                mDos.GetDosClientControlCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetDosClientControlCompletedEventArgs>(mdosPrint_GetDosClientControlCompleted);
                 mDos = null;
             }
 

@@ -16,7 +16,6 @@ using System.Diagnostics;
 using AppControls;
 using FenraTo.QueryDataProxy;
 using FenraTo.MasterProxy;
-using LDMain.Web.Reports;
 
 namespace FenraTo.QueryData.SettlementwiseDetails
 {
@@ -994,12 +993,12 @@ namespace FenraTo.QueryData.SettlementwiseDetails
 
         #region Implementation of BaseControl
 
-        public override string GetTitle()
+        public string GetTitle()
         {
             return string.Empty;
         }
 
-        public override System.Windows.Controls.Control DefaultFocusableControl
+        public System.Windows.Controls.Control DefaultFocusableControl
         {
             get { return cboSendOutputto; }
         }

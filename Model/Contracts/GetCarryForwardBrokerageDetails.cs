@@ -1,0 +1,25 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class GetCarryForwardBrokerageDetails
+    {
+        [DataMember]
+        public double BROKRATE { get; set; }
+
+        [DataMember]
+        public string BROKRS { get; set; }
+
+        [DataMember]
+        public double ENDRS { get; set; }
+
+        [DataMember]
+        public double STARTS { get; set; }
+
+        [DataMember]
+        public string AUTOSRNO { get; set; }
+    }
+}
