@@ -31,12 +31,12 @@ namespace FenraTo.DayToDay.General_Deductions
         /// exchange combos, and any other state fills cboExchangeBooktype2. On a failed or empty
         /// result, only the matching combo is cleared.
         /// </summary>
-        private void objQuanevo_getSettlementDetailsCompleted(object sender, getSettlementDetailsCompletedEventArgs e)
+        private void objQuanevo_getSettlementDetailsCompleted(object sender, FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs e)
         {
             base.IsLoading = false;
             // The handler detaches itself first, so a later getSettlementDetails call does not
             // fire this method more than once. A caller must re-attach it before every request.
-            objQuanevo.getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+            objQuanevo.getSettlementDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
             try
             {
                 if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out _listSettlementEntity, false))
@@ -263,9 +263,9 @@ namespace FenraTo.DayToDay.General_Deductions
         /// The search box is cleared before any result is used, so a failed call leaves it empty
         /// rather than showing stale rows.
         /// </summary>
-        private void objQuanevo_getCompanyListCompleted(object sender, getCompanyListCompletedEventArgs e)
+        private void objQuanevo_getCompanyListCompleted(object sender, FenraTo.QueryDataProxy.getCompanyListCompletedEventArgs e)
         {
-            objQuanevo.getCompanyListCompleted -= new EventHandler<getCompanyListCompletedEventArgs>(objQuanevo_getCompanyListCompleted);
+            objQuanevo.getCompanyListCompleted -= new EventHandler<FenraTo.QueryDataProxy.getCompanyListCompletedEventArgs>(objQuanevo_getCompanyListCompleted);
             base.IsLoading = false;
             if (mSearchBox != null)
             {
