@@ -2,7 +2,6 @@ namespace FenraTo.DayToDayProxy {
     using System;
     using System.Collections.Generic;
     using System.Windows;
-    using ProxyBase;
     using System.Windows.Interactivity;
     using System.Windows.Controls;
     using System.Windows.Markup;

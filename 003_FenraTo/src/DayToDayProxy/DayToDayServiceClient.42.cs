@@ -7,7 +7,6 @@ using System.Collections.Generic;
 using System.Data.SqlClient;
 
 using Model;
-using BLL;
 
 namespace FenraTo.DayToDayProxy
 {

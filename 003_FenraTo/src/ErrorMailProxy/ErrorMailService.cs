@@ -1,4 +1,5 @@
 namespace FenraTo.ErrorMailProxy {
+    using FenraTo.UploadProxy;
     
     
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]

@@ -1,5 +1,4 @@
 namespace FenraTo.MISReportProxy {
-    using PelriZa;
     using System;
 
     public partial class MISReportsServiceClient : System.ServiceModel.ClientBase<MISReportsService>, MISReportsService {

@@ -1,7 +1,6 @@
 #pragma warning disable 1591
 
 namespace FenraTo.MISReportProxy {
-    using BLL;
     using System;
 
     /// <remarks/>

@@ -1,10 +1,8 @@
 namespace FenraTo.MainReportProxy
 {
-    using Helpers;
     using System;
     using System.Collections.Generic;
     using System.Windows;
-    using BLL;
     using Model;
 
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService

@@ -1,10 +1,8 @@
 namespace FenraTo.MainReportProxy
 {
-    using Helpers;
     using System;
     using System.Windows;
     using Model;
-    using BLL;
 
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService
     {

@@ -12,13 +12,9 @@ using System.Security.Cryptography.X509Certificates;
 using System.ServiceModel;
 using System.Xml.Serialization;
 using FenraTo.MainReportProxy;
-using LD.Hub.Controller.EntityModel;
 using Model;
-using COMMON;
 using Model;
-using LD.Classes;
 using System.ServiceModel.Description;
-using LD.Hub.ModelBase;
 
 namespace FenraTo.MainReportProxy
 {

@@ -3,7 +3,7 @@ using System.ServiceModel;
 using System.Threading.Tasks;
 using System.Windows;
 
-using SolvoRa;
+using FenraTo;
 
 namespace FenraTo.MasterProxy
 {

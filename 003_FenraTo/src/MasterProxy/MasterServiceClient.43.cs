@@ -6,9 +6,6 @@ namespace FenraTo.MasterProxy
     using System.ServiceModel;
     using System.Threading.Tasks;
     using Model;
-    using Helpers;
-	using AldeRia.Common;
-    using LD.Master.Service;
     
     
     /// <summary>

@@ -1,4 +1,3 @@
-using BLL;
 using System.Collections.Generic;
 using Model;
 

@@ -6,7 +6,6 @@ using System.ServiceModel.Channels;
 using System.Windows;
 using Model;
 using FenraTo;
-using Utility;
 
 
 

@@ -9,7 +9,7 @@ namespace FenraTo.QueryDataProxy
     using System.Windows.Ink;
     using System.Windows.Media.Animation;
     using System.ServiceModel;
-    using SolvoRa;
+    using FenraTo;
     using Model;
 
     

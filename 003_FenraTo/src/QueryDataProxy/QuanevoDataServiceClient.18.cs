@@ -1,5 +1,4 @@
 using System;
-using SolvoRa.DataContracts;
 using System.Threading;
 using System.ServiceModel;
 using System.ServiceModel.Channels;

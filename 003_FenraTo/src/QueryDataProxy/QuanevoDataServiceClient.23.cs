@@ -6,9 +6,7 @@ namespace FenraTo.QueryDataProxy
     using System.Threading;
     using System.Windows;
     using DevExpress.Xpf.NavBar;
-    using WELVAVEX.ViewModel;
     using Model;
-    using Helper;
     using System.Collections.Generic;
 
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QueryDataProxy.QuanevoDataService>, QueryDataProxy.QuanevoDataService

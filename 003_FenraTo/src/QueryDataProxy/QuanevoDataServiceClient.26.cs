@@ -7,11 +7,9 @@ using System.Windows.Controls;
 using System.Windows.Documents;
 using System.Windows.Ink;
 using System.Windows.Media.Animation;
-using BLL;
 using DevExpress.Xpf.Core;
 using Model;
 using System.Security.Cryptography.X509Certificates;
-using LDMain.SocketService;
 namespace FenraTo.QueryDataProxy
 
 {

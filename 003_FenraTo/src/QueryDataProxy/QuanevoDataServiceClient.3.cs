@@ -6,7 +6,6 @@ namespace FenraTo.QueryDataProxy {
     using System.Collections.Generic;
     using Model;
     using TalteTra;
-    using LDAddOn.Reports;
     using System.Windows.Forms;
     using System.Windows;
     using System.Xml.Serialization;

@@ -2,7 +2,6 @@ using System;
 using System.ServiceModel;
 using System.Collections.Generic;
 using FenraTo.QueryDataProxy;
-using AldeRia.bll;
 using System.Linq;
 using System.Data.SqlClient;
 using System.Windows;

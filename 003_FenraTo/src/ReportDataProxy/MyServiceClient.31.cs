@@ -2,7 +2,6 @@ using System;
 using System.Net.Security;
 using System.ServiceModel;
 using System.Threading.Tasks;
-using SolvoRa.Report.ReportService;
 
 namespace FenraTo.ReportDataProxy
 {

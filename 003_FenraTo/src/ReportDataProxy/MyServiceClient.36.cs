@@ -1,5 +1,3 @@
-using telleVex;
-using LDAddon.bll;
 using Model;
 using System;
 using System.Collections.Generic;

@@ -1,11 +1,10 @@
 using System;
 using TalteTra;
 using Model;
-using WELVAVEX.ServiceProxy;
+using FenraTo.ServiceProxy;
 using Model.AdvancedSearch;
 using System.ServiceModel;
 using ServiceFactory = TalteTra.ServiceFactory;
-using SolvoRa.Report.ReportService;
 
 
 namespace FenraTo.ReportDataProxy

@@ -1,6 +1,6 @@
 namespace FenraTo.ServiceProxy
 {
-    using WELVAVEX.ServiceProxy;
+    using FenraTo.ServiceProxy;
     using System;
     using System.Collections.Generic;
     using System.CodeDom.Compiler;

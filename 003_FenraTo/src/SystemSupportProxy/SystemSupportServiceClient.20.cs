@@ -2,8 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.ServiceModel;
 using System.Windows;
-using BLL;
-using BLL.SystemSupport;
 using Model;
 
 namespace FenraTo.SystemSupportProxy

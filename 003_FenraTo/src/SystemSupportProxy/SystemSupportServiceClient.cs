@@ -5,7 +5,7 @@ namespace FenraTo.SystemSupportProxy
     using System.ComponentModel;
     using System.Diagnostics;
     using System.Windows;
-    using SolvoRa;
+    using FenraTo;
     using Model;
 
     public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase<SystemSupportService>,SystemSupportService

@@ -6,7 +6,6 @@ using System.Threading.Tasks;
 using System.Windows;
 using System.Xml.Serialization;
 using Model;
-using BLL;
 
 namespace FenraTo.iTradeProxy {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
