@@ -24,9 +24,7 @@ namespace FenraTo.AddonProxy {
                     // process under the current user; when it is false, the same operation goes
                     // through a newly created service client.
                     if (this.alhr.TwoTier)
-                    {
-                        state.mResult = new BLL.bllForm10DBVerification(this.alhr.CurrentUserObj).LASClientAutoMarkup(this.FirmNumber, this.FinancialYear, this.SecondFimrnumber);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -95,9 +93,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alhv.TwoTier)
-                    {
-                        state.mResult = new BLL.bllBasketBreakup(this.alhv.CurrentUserObj).getShortageTradeFile(this.lstShortageTrade);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -148,9 +144,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alhz.TwoTier)
-                    {
-                        state.mResult = new BLL.bllBasketBreakup(this.alhz.CurrentUserObj).getArbitrialCloseOut(this.lstArbitrialCloseOut);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -199,9 +193,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alid.TwoTier)
-                    {
-                        state.mResult = new BLL.bllOffsetDrCr(this.alid.CurrentUserObj).ExchangeMaster();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -251,9 +243,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alih.TwoTier)
-                    {
-                        state.mResult = new BLL.bllOffsetDrCr(this.alih.CurrentUserObj).NilBrokerage(this.NilBrokerage);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -305,9 +295,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alil.TwoTier)
-                    {
-                        state.mResult = new BLL.bllJournalVoucher(this.alil.CurrentUserObj).ReinitializeJournalVoucher(this.VoucherType, this.tnReInitilization);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -357,9 +345,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alip.TwoTier)
-                    {
-                        state.mResult = new BLL.bllJournalVoucher(this.alip.CurrentUserObj).FillTotalParam();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -408,13 +394,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alit.TwoTier)
-                    {
-                        message = string.Empty;
-                        // The message the local call writes back is never read, and the remote
-                        // call has no such parameter. Both modes therefore report only the result,
-                        // or an exception.
-                        state.mResult = new BLL.bllBasketBreakup(this.alit.CurrentUserObj).getHavalaCopy(this.lstBasketBreakUp, ref message);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -464,9 +444,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alix.TwoTier)
-                    {
-                        state.mResult = new BLL.bllBasketBreakup(this.alix.CurrentUserObj).getCommodityDelivery(this.lstBasketBreakUp);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -516,9 +494,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljb.TwoTier)
-                    {
-                        state.mResult = new BLL.bllBasketBreakup(this.aljb.CurrentUserObj).getProductStockMovement(this.lstProductStockMovement);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -579,13 +555,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljf.TwoTier)
-                    {
-                        // The local call takes the file name and detail by ref at the end of its
-                        // argument list, while the remote call takes them as out parameters at the
-                        // front. Both write directly into the state fields that are later packed
-                        // into the event.
-                        state.mResult = new BLL.bllEffLedgerBal(this.aljf.CurrentUserObj).EffectiveLedgerBal(this.ClientCode, this.lnSegment, this.Segment, this.TransDate, this.lnExportclearbalance, this.lnForthadddr, this.tcOption, this.tcMainstring, this.tnEntirecompanies, ref state.tcFileName, ref state.vFileDetail);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -640,11 +610,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljj.TwoTier)
-                    {
-                        // The bank-response output file comes back by ref in local mode and by out
-                        // in remote mode. Either way it lands in the same state field.
-                        result.mResult = new BLL.bllUnMarkBankRecon(this.aljj.CurrentUserObj).getBankResponse(this.lstBankResponse, ref result.loOutFile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         webClient = ServiceFactory.CreateAddonServiceClient();
@@ -695,12 +661,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljn.TwoTier)
-                    {
-                        message = string.Empty;
-                        // As in the havala copy request, the ref message is thrown away. Any
-                        // problem reaches the handler only if it is thrown.
-                        state.mResult = new BLL.bllBasketBreakup(this.aljn.CurrentUserObj).getNoDmtDelivery(this.lstNoDmtDelivery, this.tdTransDate, ref message);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -750,15 +711,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljr.TwoTier)
-                    {
-                        // The market-rate refresh also returns role buttons through the owner's
-                        // shared RoleButtonArrey, passed by ref.
-                        state.mResult = new BLL.bllNBFCValuation(this.aljr.CurrentUserObj).RefreshMisMarketRate(ref this.aljr.RoleButtonArrey);
-                        // This turns the array into the list form that the remote branch produces
-                        // through its out parameter. If the refresh throws, this line never runs
-                        // and RoleButton is left as it was.
-                        this.aljr.RoleButton = new System.Collections.Generic.List<string>(this.aljr.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -814,9 +767,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljv.TwoTier)
-                    {
-                        state.mResult = new BLL.bllNBFCValuation(this.aljv.CurrentUserObj).MarketRateFile(this.lstMisMarketRateData);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -870,9 +821,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljz.TwoTier)
-                    {
-                        state.mResult = new BLL.bllUnMarkBankRecon(this.aljz.CurrentUserObj).GetCALTATRAContract(this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tcScripmasterfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -924,9 +873,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alkd.TwoTier)
-                    {
-                        state.mResult = new BLL.bllBasketBreakup(this.alkd.CurrentUserObj).GetSolvazaScrip(this.tdFromDate, this.tdToDate, this.OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -977,9 +924,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alkh.TwoTier)
-                    {
-                        state.mResult = new BLL.bllBasketBreakup(this.alkh.CurrentUserObj).GetAuditNotionalMF(this.tdFromDate, this.tdToDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -1028,9 +973,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alkl.TwoTier)
-                    {
-                        state.mResult = new BLL.bllBasketBreakup(this.alkl.CurrentUserObj).getBranchCode();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -1077,11 +1020,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alkp.TwoTier)
-                    {
-                        // Despite its name, tcOutputfile is a clsZipFile. It is filled by ref
-                        // locally and by out remotely.
-                        result.mResult = new BLL.bllOffsetDrCr(this.alkp.CurrentUserObj).SebiMtfOffsetdrcr(this.vGetOffDeCrExeParm, ref result.tcOutputfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         webClient = ServiceFactory.CreateAddonServiceClient();
@@ -1134,17 +1073,7 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alkt.TwoTier)
-                    {
-                        // vCount and the owner's RoleButtonArrey are passed by ref, so the
-                        // business layer fills them in place. RoleButtonArrey belongs to the
-                        // client instance, which means every request on that client shares it.
-                        state.mResult = new BLL.BLLGlobaloffset(this.alkt.CurrentUserObj).getHRTEntryDetails(this.vRecordnumber, this.AllRecords, ref state.vCount, ref this.alkt.RoleButtonArrey);
-                        // This copies the array into a fresh list so that RoleButton has the same
-                        // shape in both modes: the remote call returns a list directly, while the
-                        // local call fills an array. If the call above throws, this line is
-                        // skipped and RoleButton keeps its previous value.
-                        this.alkt.RoleButton = new System.Collections.Generic.List<string>(this.alkt.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();

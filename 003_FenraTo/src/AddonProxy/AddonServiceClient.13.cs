@@ -24,9 +24,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.BLLGlobaloffset(CurrentUserObj).UpdateHRTEntryDetails(vGlobalOffsetMaster, useraction);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -64,9 +62,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllAutoScheduler(CurrentUserObj).InsertData(lstDetails);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -104,9 +100,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllHirerchymaster(CurrentUserObj).GetHirerchyDetails();
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -144,9 +138,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllHirerchymaster(CurrentUserObj).AddHirerchyMaster(param);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -187,10 +179,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllHirerchymaster(CurrentUserObj).GetHierarchyDetails(vRecordnumber, AllRecords, OptionType , out vCount ,out RoleButtonArrey);
-                            RoleButton = new List<string>(RoleButtonArrey);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -228,9 +217,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllHirerchymaster(CurrentUserObj).HierarchyExcelDet(tcSearchKey, tcsubstring);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -268,9 +255,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.BLLFrontEndPreference(CurrentUserObj).SaveData(mTempSetting, UserAction);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -308,9 +293,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.BLLFrontEndPreference(CurrentUserObj).GetFrontendTempData();
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -348,9 +331,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllOnlineOfflineBrokerageSave(CurrentUserObj).getSelectionDetails(out RoleButtonArrey);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -388,9 +369,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getKycDoc(ClientCode, FileType);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -431,9 +410,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getExchfilename(tcExchange, tdTransactiondate, tcFileType, tcBooktypecode, tcBankcode, tcBankfileformat, tnSettlement, out tcFileFormat);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -471,9 +448,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllmutualfundSM(CurrentUserObj).getCanclibank(tcOpt, tnEntireClient, tcStartclientcode, tcEndclientcode, tcClientfilter, FileExt);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -511,9 +486,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllmutualfundSM(CurrentUserObj).getcanaraexport(tcfilename);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -546,9 +519,7 @@ namespace FenraTo.AddonProxy {
                 byte[] mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getSampleFiles(cFileType, cInternalFileFormat);
-                    } else {
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
                         mResult = proxy.getSampleFiles(cFileType, cInternalFileFormat);
                     }
@@ -591,9 +562,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllUserConfig(CurrentUserObj).SendForgetPassword(cUserID, cUserName, cFirmNumber, cEmailID, cMobileNo, cSendingFrom, out vVerificationCode);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -631,9 +600,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllUserConfig(CurrentUserObj).SetUserPassword(cUserID, cUserName, cFirmNumber, cPassword, cVerificationCode);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -676,9 +643,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllmutualfundSM(CurrentUserObj).getdealerrank(vparam, out lcFilename, out tcdealerfile);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -717,9 +682,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllUserConfig(CurrentUserObj).GetFormDefaultParam(cOptionName, nReportCode);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -757,9 +720,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllLDClassLibrary(CurrentUserObj).SaveDefSetting(mParam);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -796,9 +757,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllUserConfig(CurrentUserObj).SendOTP(cUserID, cFirmNumber, cOtpMedium);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -836,9 +795,7 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new BLL.bllLDClassLibrary(CurrentUserObj).GetRolesDetails(AddRole, EditRole, DeleteRole);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();

@@ -13,9 +13,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllLDClassLibrary(this.CurrentUserObj).DownloadFileBll(FileName);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.DownloadFile(FileName);
@@ -40,10 +38,7 @@ namespace FenraTo.AddonProxy {
                 int vCount = 0;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).getCTCLTemplateMasterView(vRecordnumber, AllRecords, tcCalledFor, ref vCount, ref this.RoleButtonArrey);
-                        this.RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetCTCLTemplateMasterRecords(out vCount, out this.RoleButton, vRecordnumber, AllRecords, tcCalledFor);
@@ -67,10 +62,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).getCTCLTemplateMasterGrid(InstTempID,InstTempCode, ref this.RoleButtonArrey);
-                        this.RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetCTCLTemplateMasterGrid(out this.RoleButton, InstTempID, InstTempCode);
@@ -94,9 +86,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).getCTCLTemplateInstrumentDet();
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getCTCLTemplateInstrumentDetail();
@@ -120,9 +110,7 @@ namespace FenraTo.AddonProxy {
                 string _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).getCTCLTempMasterSaveData(vMasterGrid, vMasterData, UserAction);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getCTCLTemplateMasterSave(vMasterGrid, vMasterData, UserAction);
@@ -146,9 +134,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).LoadEquateData(Segment,Code, Symbol, Series, InstrumntName, ExpiryDate, OptionType, StrikePriceFrom, StrikePriceTo, DateChange);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.LoadEquateData(Segment, Code, Symbol, Series, InstrumntName, ExpiryDate, OptionType, StrikePriceFrom, StrikePriceTo, DateChange);
@@ -172,9 +158,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).LoadExpiryDate(Segmnet);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.LoadExpiryDate(Segmnet);
@@ -198,9 +182,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).fillBuySell();
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.fillBuySell();
@@ -224,9 +206,7 @@ namespace FenraTo.AddonProxy {
                 string _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).UpdateInstruTempDetails(objInstruTempDetParams);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.UpdateInstruTempDetails(objInstruTempDetParams);
@@ -250,9 +230,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).GetDataValidtion(lnOrderPreference,lcFirstExchange, lcSecondExchange, lcOffsetAc);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetDataValidation(lnOrderPreference,lcFirstExchange, lcSecondExchange, lcOffsetAc);
@@ -277,10 +255,7 @@ namespace FenraTo.AddonProxy {
                 int vCount = 0;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).GetGlobaloffset(vRecordnumber, AllRecords, ref vCount, ref this.RoleButtonArrey);
-                        this.RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetGlobalOffsetMaster(out vCount, out this.RoleButton, vRecordnumber, AllRecords);
@@ -304,9 +279,7 @@ namespace FenraTo.AddonProxy {
                 string _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).UpdateGlobaloffsetMaster(vGlobalOffsetMaster, useraction);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.UpdateGlobalOffsetMaster(vGlobalOffsetMaster, useraction);
@@ -330,9 +303,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).GetGlobalOffsetAccCriteria(searchCriteria);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getGlobalOffsetAccCriteria(searchCriteria);
@@ -356,9 +327,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).getOffSetAccDetails(lcOffsetac, lcSubString);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getOffSetAccDetails(lcOffsetac, lcSubString);
@@ -383,9 +352,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).getOffsetDrCr();
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetOffSetDrCrDetails();
@@ -411,9 +378,7 @@ namespace FenraTo.AddonProxy {
                 List<Model.SMSSEND> UpdateList = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllSMS(this.CurrentUserObj).bllSMSSENDZIP(ReportCode, FileName,ref UpdateList, ref Errorlist, null);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.SendSMS(out UpdateList, out Errorlist, ReportCode, FileName);
@@ -437,9 +402,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllWriteOffBal(this.CurrentUserObj).getWritoffBal();
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getWritoffBal();
@@ -464,9 +427,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile OutputDatFile = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllWriteOffBal(this.CurrentUserObj).ExProcWriteOff(vGetWriteOffExProcExeParm, icfiledirectoryPath, nchkFilegen, FileName, ref OutputDatFile);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.ExProcWriteOff(out OutputDatFile, vGetWriteOffExProcExeParm, icfiledirectoryPath, nchkFilegen, FileName);
@@ -490,9 +451,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllLDClassLibrary(this.CurrentUserObj).getClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
@@ -516,9 +475,7 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllOffsetDrCr(this.CurrentUserObj).getOffsetDrCrDetails(OptionName);
-                    }
+                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetOffSetDetails(OptionName);

@@ -35,9 +35,7 @@ namespace FenraTo.DayToDayProxy
                     // service. Both branches must pass the same arguments in the same order, or
                     // the two modes will give different results.
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBenToClient(CurrentUserObj).bentoclimarginformula(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatacriteria, tcFirmnumber, tnBalancemargin, tnProductgroup, tnLoginfirm, tcSeries, tnClitypeusd, tnProdtypeusd, tnBdrcodeusd, tnClicatusd, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tnIncludemargin, tdCommoditydate, tcComFirmnumber, tnSchemeper, tnDelayedpaycharges, tnDpcharges, tdDpstartdate, tdDpenddate, tnBentopoolcharge, tnIntercharge, tnOffmarket, tdMarketdate, tnInpercentage, tnBothside, tnPerscriponlyonce, tcDematfilter, tnIgnoremaxlogic, tnExcludepoa, tcXmlFile, tcReqXmlfile, tlRequested, ExcelFileName, tnSpanchargecode, tnFuturereceipt, tnExcludeSuspendedscrip, tdSpandate, tnIgnorePoabenefitflag, tnTransfermodeclearance, tnIgnorecusaaccount, tnage, tnIgnorePOAValuation, tnDeducttodayqty, tdPoadate, tnIgnoreFundedstocks, tnExcludeSebimtfledgerbalance);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A new service client is created for each call and is not closed or
@@ -84,9 +82,7 @@ namespace FenraTo.DayToDayProxy
                     // In two-tier mode, bllBenToClient runs locally with the current user object.
                     // The parameter order must match the remote bentocliformula call below.
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBenToClient(CurrentUserObj).bentocliformula(tdFinupto, tnIncludefobal, tdEffectivedate, tnIgnorefirmnumber, tnProductselection, tnProductcode, tnClearbalance, tdHoldingupto, tnHaircut, tdPoadate, tdPayoutdate, tcXmlFile, tcReqXmlfile, tcDematdetails, tnIgnorevalfactor, tnIgnoreamount, tnStockholddr, tcFirmFilter, tlRequested, ExcelFileName, tnExcludeMutualfund, tnPoaEffectivedate, tdPoaEffectivedate, tnIncludemargin, tnIncludecollateral, tnAddPurchasehaircut, tnExcludespanfortimes, tnOnlyFinance, tnIgnorepursales, tnValfactorfirst, tnTransfermodeclearance, tdSpandate, tnCusaccount, lcOptionName, tnAscendingorder, tnchkExcludeSEBIMTFLedger, tnIncludecashmargin);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -124,9 +120,7 @@ namespace FenraTo.DayToDayProxy
                 {
                     // Local and remote calls take the same twelve arguments in the same order.
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBenToClient(CurrentUserObj).bentocliinsert(tcExchcode, tcBooktypecode, tnSettlement, tdExecutiondate, tcReasonfortransfer, tdTransferdate, tcXmlFile, tnMarformula, tcOption, tdTodaydate, tlGeneratepledgerequest, tlGenerateonlyotp);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -162,11 +156,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The local business method returns the file name through a ref argument
-                        // placed in the middle of its list, after tnPoaAccounttransfer.
-                        mResult = new BLL.bllAutoBeneficiary(CurrentUserObj).Autobentransfer(tnDatasessionid, tcExchangecode, tcBooktypecode, tnSettlement, tnAngleselection, tdEffectivedate, tdFinupto, tnIgnoreamount, tcDematsettlementfilter, tcBackend, tnDisplayledgerbalances, tnClearbalance, tnIgnorefirmnumber, tcFirmfilter, tnIncludefobal, tcBranchFilter, tcDematdetails, tnIncludemargin, tcCashsettlementfilter, ExcelFileName, tnPoaAccounttransfer, ref vXmlFileName, tnSipformula, tcBranchxmlfile, tnHoldLasclient, _SelSettle, tnTransfermodeclearance, tnPledgetransfer, tlIgnoreOtpMtfstatus);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -207,9 +197,7 @@ namespace FenraTo.DayToDayProxy
                     // Both branches pass the same argument list; a change to one must be mirrored
                     // in the other.
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllAutoBeneficiary(CurrentUserObj).Autobenformula(tnDatasessionid, tnAngleselection, tdTransactiondate, tdEffectivedate, tdFinupto, tnIgnoreamount, tcDematsettlementfilter, tcBackend, tnDisplayledgerbalances, tnClearbalance, tnIgnorefirmnumber, tcFirmfilter, tnIncludefobal, tcBranchFilter, tcDematdetails, tnIncludemargin, tcCashsettlementfilter, ExcelFileName, tcXmlFile, tnIgnorePartialdelivery, tnPoaEffectivedate, tdPoaEffectivedate, tnHaircut, tnIgnorevalfactor, StockValue, tdPoadate, tnAddPurchasehaircut, tnIgnoreOspurchases, tnOssalesper, tnIgnorePoaamount, tdSpandate, tnTransfermodeclearance, tnAdditionalfinper, tnAdditionalspanper, tnIgnoreSebiMTF, tnPoaaccounttransfer, tnIncludecashmargin);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -244,9 +232,7 @@ namespace FenraTo.DayToDayProxy
                     // The local path goes through bllAutoBeneficiary and the remote path through
                     // SaveAutobentransfer, with identical arguments.
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllAutoBeneficiary(CurrentUserObj).SaveAutobentransfer(tcXmlFilename, tdTransactiondate, ExchBooktypeFilter, tnPledgetransfer, tcPledgeedpcode, tcPledgeedpid, tcEntrydoneat, tnPoaaccounttransfer);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -278,12 +264,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // Locally this calls getExchangeBookTypeDetails on bllSettelmentClose,
-                        // while remotely it calls getSettlementClose. The two names differ, but
-                        // both fill the same result slot.
-                        mResult = new BLL.bllSettelmentClose(CurrentUserObj).getExchangeBookTypeDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -318,11 +299,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The local method returns the export file through ref; the remote proxy
-                        // below uses out.
-                        mResult = new BLL.bllSettelmentClose(CurrentUserObj).getSettlement(o, ref tcExportfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -356,11 +333,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The local call returns nothing directly; both values come back through
-                        // ref parameters.
-                        new BLL.bllCashBankPayDetails(CurrentUserObj).getLastChqNoWithDRCR(AccountCode, SeriesCode, ref LastChqNo, ref BankBalance);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -401,10 +374,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // Locally the four extra values come back through trailing ref arguments.
-                        mResult = new BLL.bllCashBankPayDetails(CurrentUserObj).getCashBankPayDetails(vOpt, Mode, ref vCBDetail, ref AllowSplJv, ref BankBalance, ref DefBranch);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -438,11 +408,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The local path uses bllSearchDetails.CashBankPay, and the remote path
-                        // uses CashBankPaySearch, with the same two arguments.
-                        mResult = new BLL.bllSearchDetails(CurrentUserObj).CashBankPay(vFilter, vBranchCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();

@@ -37,9 +37,7 @@ namespace FenraTo.DayToDayProxy {
                     // here against CurrentUserObj and runs in this process. Otherwise a fresh
                     // service proxy comes from ServiceFactory. Both paths must return the same
                     // type, because mResult is typed once for both.
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).getBrTrnClientlisttable(tcCashstring, tcFostring, CalledFrom, tcOption, tdTransactiondate, lcFilter, tnRecalculatebrokerage, loRow);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         // A new proxy is created for every call, so this instance's own channel is
                         // never shared across worker threads. The proxy created here is not closed
@@ -107,9 +105,7 @@ namespace FenraTo.DayToDayProxy {
                 try {
                     // In two-tier mode this uses the same business class as the brokerage-transfer
                     // calls, bllAutoBrTransTransfer.
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).CheckActiveInactiveClients(Clientcode, Calledfrom);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.CheckActiveInactiveClients(Clientcode, Calledfrom);
@@ -167,9 +163,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).getTransactionDataforBrTransfer(tcCashsettlementfilter, tcFosettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcTerminalfilter, tnInstitutionalmarker, tcProductfilter, tcTransactiontype, tcTerminalcodefilter, tchecklockstatus, tcTradenumber, tcTradesource, tcCpCode);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         // The argument order here has to match the business-layer call above
@@ -218,9 +212,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).fngetclientnetrate(lcFileName, ReplaceCode, ReplaceProdcutCode, OptionName);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.getclientnetrate(lcFileName, ReplaceCode, ReplaceProdcutCode, OptionName);
@@ -262,9 +254,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).setClienttradesforbrtrf(lcFileName);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.Clientradesforbrtrf(lcFileName);
@@ -314,9 +304,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).UpdateClDailytranedit(tcExchcode, tcBooktypecode, tnSettlement, tcXmlfile, tcTrantype, tcClearexchcode, tcClearbooktypecode, tnClearsettlement);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.UpdateClDailytranedit(tcExchcode, tcBooktypecode, tnSettlement, tcXmlfile, tcTrantype, tcClearexchcode, tcClearbooktypecode, tnClearsettlement);
@@ -363,9 +351,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).UpdateOfsTrftran(mList, tcXmlfile, tcClientcode, tcScripcode, tdTrandate);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.UpdateOfsTrftran(mList, tcXmlfile, tcClientcode, tcScripcode, tdTrandate);
@@ -412,9 +398,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).getOFSTrntrfdet(mList, tdTransactiondate, tcClientcode, tcScripcode, tcBuysell, tcAllocationmethod);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.getOFSTrntrfdet(mList, tdTransactiondate, tcClientcode, tcScripcode, tcBuysell, tcAllocationmethod);
@@ -460,9 +444,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).getClientlisttable(tcCashstring, tcFostring, CalledFrom, lcFilter, OptionType);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.GetDematShareClientList(tcCashstring, tcFostring, CalledFrom, lcFilter, OptionType);
@@ -514,9 +496,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).getDematTransactionData(tcDematsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcMethod, tcTrantype, tcDepository, tcExcashsettlementfilter, tchecklockstatus, Option);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.GetDematTransactionforDelete(tcDematsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcMethod, tcTrantype, tcDepository, tcExcashsettlementfilter, tchecklockstatus, Option);
@@ -561,9 +541,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).setDelteFileName(lcFileName, tdTransactionDate, tcClientCode, tcScripCode);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.DeleteDematShareDeltionFile(lcFileName, tdTransactionDate, tcClientCode, tcScripCode);
@@ -609,9 +587,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).getPhysicalSharesForDelete(tcPhysicalsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.getPhysicalSharesForDelete(tcPhysicalsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter);
@@ -656,9 +632,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).setPhysicaltradesfordelete(tcXmlFilename, tdTransactionDate, tcClientCode, tcScripCode);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.setPhysicaltradesfordelete(tcXmlFilename, tdTransactionDate, tcClientCode, tcScripCode);
@@ -701,9 +675,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).CheckSettlementLockForDelete(tcSettlementfilter);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.CheckSettleLock(tcSettlementfilter);
@@ -745,9 +717,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllDematshareInOutEdit(client.CurrentUserObj).getDematShareEditionDet(param);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.getDematShareEditionDet(param);
@@ -789,9 +759,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllDematshareInOutEdit(client.CurrentUserObj).getDematShareEditionDetZoom(listDematEditition);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.getDematShareEditionDetZoom(listDematEditition);
@@ -837,9 +805,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllDematshareInOutEdit(client.CurrentUserObj).SaveDematShareEditionDet(listDematEdititionparam, listDematEditition, param, listdeleteditems);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.SaveDematShareEditionDet(listDematEdititionparam, listDematEditition, param, listdeleteditems);
@@ -884,9 +850,7 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllAutoDematModification(client.CurrentUserObj).getAutoDematModiCllist(tcCashstring, tcFostring, CalledFrom, lcFilter);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.AutoDematCllist(tcCashstring, tcFostring, CalledFrom, lcFilter);

@@ -23,9 +23,7 @@ namespace FenraTo.DayToDayProxy {
                     // differently spelled methods (GetFirmbehaviour here, GetfirmBehaviour
                     // remotely), so renaming one side does not rename the other.
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).GetFirmbehaviour();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -71,9 +69,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).GetBatch();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -110,9 +106,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).GetInstnetrate(tcExchangecode, tcBooktypecode, tcNewClientCode, tcScripCode, tcBuySell, tnMarket, tnQuantity, tdtrandate, tnProduct);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -148,9 +142,7 @@ namespace FenraTo.DayToDayProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getClientlist();
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -186,9 +178,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).Checkinstclient(tcclientcode, tcExch, tcFamilyfilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -225,12 +215,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The argument order here must stay identical to the remote call below.
-                        // Both lists are long and positional, so a swapped int flag would compile
-                        // silently.
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getInstitutionalsumm(tcExchangecode, tcBooktype, tnSettlement, tcClientfilter, tdTransactiondate, tnPrintbouncecontract, tnOnlyfailures, tlContbillcombile, tcExchoperation, tcScripfilter, tnSortorder, tnEntirecontract, tnstartcontractno, tnendcontractno, tnIgnoresubbrok, tnIgnoreeconfirmation, tnIgnorefamily, tcSaudatype, tcOptionname, tnTurnoverautorein, tnRunTurnbrokonrefresh, tcBooktypecode, tnManualoverride);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -266,9 +251,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getinstfamily(tcExchgroupvallan, tdTransactiondate, tcFamily, lcOption, lcClientlistoption);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -308,11 +291,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // Twenty-four positional arguments. The order must match ExecuteInstupdate
-                        // on the service contract exactly.
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExProcDataUpdation(tcfilename, tcExchcode, tcgroupcode, tnvallan, tdSaudadate, tcScripcode, tcScripname, tcBuysell, tcSaudatype, tcOperation, tnProduct, tnSubProduct, tcOldClientid, tnBlockdeal, tnAllturnbrokY, mCashrestlist, tbCashsegment, tnOldinstmrk, tbRunTurnoverBrokerage, tbTurnAutoreinitialize, tcClearexchcode, tcClearbooktypecode, tcClearbooktype, tnClearvallan);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -349,9 +328,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExProcCashTurnbrok(tcExchcode, tcBooktype, tcBooktypecode, tnVallan, tdTrandate, tnOptionpremiumcheck, tnIgnorecustodiantrad, tnManualoverride, tnOnlyInst, tnOnlyFamily, tcStartfamily, tnOnlyClient, tcStartClient, tnOnlyScrip, tcStartscrip, tnInstitutionalmarket, tcOptionType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -387,9 +364,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExProcinstunmark(mTradeList);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -425,9 +400,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExProcCashRestoremarket(tcExchcode, tcBooktype, tcBooktypecode, tnVallan, tcClientcode, tcScripcode, tcBuySell, tninstitutionlot, tninstitutionmarker, tnBlockdeal, tcOptionType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -464,9 +437,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExecuteProcFoRestoremarket(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tcBuySell, tninstitutionmarker, tnStrikePrice, tcOptiontype);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -508,12 +479,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The BLL takes the two out parameters in the middle of its list, after
-                        // tcResponsefile. The remote proxy takes them first. Each call site must
-                        // follow its own callee's order.
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getBse6a7afile(tcExchangecode, tcBooktypecode, tnSettlement, tdtrandate, tcExchangeOperation, tcOddlotbooktypecode, tnOddlotsettlement, tcResponsefile, out tcBSE6a7afile, out vFileDetail, IsZoomCall, tcZoomMenuDetails, tcT1booktypecode, tnT1Settlement, tcOddlotT1booktypecode, tnT1OddlotSettlement);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -553,9 +519,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getorderandtrade(tcExchangecode, tcBooktypecode, tnSettlement, tcClientCode, tcScripCode, tnBlockdeal, tnInstMark, tcBuySell, tnStrikeprice, tcOptiontype, tbCashSegment, tcMenuOptiontype, tnProductcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -594,12 +558,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The BLL takes the out parameter second to last, before tnProductcode.
-                        // The remote proxy takes it first. Keep both call sites aligned with their
-                        // own signatures when parameters change.
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getorderwisedet(tcExchangecode, tcBooktypecode, tnSettlement, tcClientCode, tcScripCode, tnBlockdeal, tnInstitutionallot, tcBuySell, tnStrikeprice, tcOptiontype, tbCashSegment, tcMenuOptiontype, out tcXMLFileName, tnProductcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();

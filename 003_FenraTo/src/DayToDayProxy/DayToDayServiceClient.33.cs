@@ -28,10 +28,7 @@ namespace FenraTo.DayToDayProxy {
                     // ServiceFactory. Both branches must return the same type so the completion
                     // args are identical either way.
                     if (TwoTier)
-                    {
-                        BLL.BllManualReconciliation objManualReconciliation = new BLL.BllManualReconciliation(CurrentUserObj);
-                        mResult = objManualReconciliation.SaveMannualRecoDetails(tcBankrecoxmlfile, vBankCode, vClearenceDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A fresh service client is created on every call and is never closed or
@@ -80,10 +77,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.BllManualReconciliation objManualReconciliation = new BLL.BllManualReconciliation(CurrentUserObj);
-                        mResult = objManualReconciliation.getMonthYearDetails(tnStartYear, tnEndYear);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -117,10 +111,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.BllManualReconciliation objManualReconciliation = new BLL.BllManualReconciliation(CurrentUserObj);
-                        mResult = objManualReconciliation.getClientSec(tcBankCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -153,10 +144,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllIBTLookup objManualReconciliation = new BLL.bllIBTLookup(CurrentUserObj);
-                        mResult = objManualReconciliation.GetIBTLookup();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -190,10 +178,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllIBTLookup objManualReconciliation = new BLL.bllIBTLookup(CurrentUserObj);
-                        mResult = objManualReconciliation.UpdateIBT(vIBT);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -227,10 +212,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllCustodianDVPTradeBreakup objCustodianDVPTradeBreakup = new BLL.bllCustodianDVPTradeBreakup(CurrentUserObj);
-                        mResult = objCustodianDVPTradeBreakup.getCustodialClientlisttable(tcCashstring, tcFostring, tnclientcodeAngle, tnScripCodeAngle);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -265,10 +247,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllCustodianDVPTradeBreakup objCustodianDVPTradeBreakup = new BLL.bllCustodianDVPTradeBreakup(CurrentUserObj);
-                        mResult = objCustodianDVPTradeBreakup.SetCustodialDVPBreakup(Exchcode, Groupcode, Vallan, ClientCode, ScripCode, Operation);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -303,18 +282,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllScripWiseMarkupDelivery objScripWiseMarkupDelivery = new BLL.bllScripWiseMarkupDelivery(CurrentUserObj);
-                        // RoleButtonArrey and RoleButton are instance members, not locals. Two
-                        // overlapping calls on one client can overwrite each other's role buttons
-                        // before either completion runs, so a handler may see the list from a
-                        // different call.
-                        mResult = objScripWiseMarkupDelivery.getNoDeliveryInformation(SettlementFilter, OptionName, FilterString, ref RoleButtonArrey);
-                        // This list is built only after the business call returns. If that call
-                        // throws, RoleButton keeps whatever an earlier call left in it, and that
-                        // stale value is what line 277 reports.
-                        RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -351,10 +319,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllScripWiseMarkupDelivery objScripWiseMarkupDelivery = new BLL.bllScripWiseMarkupDelivery(CurrentUserObj);
-                        mResult = objScripWiseMarkupDelivery.GetXMLFileName(FileName, RateOfAmount, FilterCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -389,10 +354,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllScripWiseMarkupDelivery objScripWiseMarkupDelivery = new BLL.bllScripWiseMarkupDelivery(CurrentUserObj);
-                        mResult = objScripWiseMarkupDelivery.getClientlisttable(tcCashstring, tcFostring, tnclientcodeAngle, tnScripCodeAngle, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -427,13 +389,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllShortageAllocation objbllShortageAllocation = new BLL.bllShortageAllocation(CurrentUserObj);
-                        mResult = objbllShortageAllocation.InternalMarketShortage(SettlementFilter, Exchange, BookType, Settlement, AllowReduction, InternalCode, tcProductfilter, tdMarketdate, ref RoleButtonArrey);
-                        // The list is rebuilt from the shared array after the call, so it reflects
-                        // whichever call last wrote RoleButtonArrey.
-                        RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -467,10 +423,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllShortageAllocation objbllShortageAllocation = new BLL.bllShortageAllocation(CurrentUserObj);
-                        mResult = objbllShortageAllocation.GetShortageXMLFile(FileName, FilePath, FilterCriteria, tcInternalcode, tdPayoutdate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -503,10 +456,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllShortageAllocation objbllShortageAllocation = new BLL.bllShortageAllocation(CurrentUserObj);
-                        mResult = objbllShortageAllocation.GetInternalCode(InternalCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -540,10 +490,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
-                        mResult = objbllYesBankReceipt.YesBank(fileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -578,10 +525,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
-                        mResult = objbllYesBankReceipt.GetAccountNumber(ClientCode, AccountNumber, tcOptionType, ref RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -617,10 +561,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
-                        mResult = objbllYesBankReceipt.GetClientCode();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -653,10 +594,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
-                        mResult = objbllYesBankReceipt.GetNarrationCode();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -693,13 +631,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
-                        // The in-process signature passes the two extra outputs by ref near the
-                        // end. The remote one passes them by out at the front. tnPurpose also sits
-                        // in a different position between the two.
-                        mResult = objbllYesBankReceipt.YesBankAdd(fileName, tcYesbankXmlfile, tdVoucherdate, tcSeriescode, tcSeriestag, Narration1, Narration2, Narration3, Narration4, tcCashbankcode, tcExchangecode, tcFilepath, tcYesbankcode, tdShortDate, OptionName, tnPurpose, ref tcVoucherfile, ref vFileDetail);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -737,12 +669,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
-                        // Here tnPurpose follows the ref outputs, while in YesBankAdd it precedes
-                        // them, so the two business methods are not interchangeable.
-                        mResult = objbllYesBankReceipt.AtomYesBankAdd(fileName, tcYesbankXmlfile, tdVoucherdate, tcSeriescode, tcSeriestag, Narration1, Narration2, Narration3, Narration4, tcCashbankcode, tcExchangecode, tcFilepath, tcYesbankcode, tdShortDate, OptionName, ref tcVoucherfile, ref vFileDetail, tnPurpose);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();

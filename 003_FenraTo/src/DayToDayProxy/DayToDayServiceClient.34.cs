@@ -29,9 +29,7 @@ namespace FenraTo.DayToDayProxy {
                     // CurrentUserObj. Otherwise a fresh service client is created for every call,
                     // so no client state is shared between calls.
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllYesBankReceipt(CurrentUserObj).GetYesBankImage(ImageName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -63,9 +61,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllYesBankReceipt(CurrentUserObj).AtomBankAdd(tcAtombankXmlfile, BranchCode, tnThirdpartycollection, tcThirdPartyaccount);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -94,9 +90,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllYesBankReceipt(CurrentUserObj).PaymentImportData(tcAtombankXmlfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -125,9 +119,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllMakerChecker(CurrentUserObj).PaymentCheckerMaker(tdEffectiveDate, tdLastDate, IncludeFO, ThisrPartyCheque, OptioName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -159,9 +151,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllMakerChecker(CurrentUserObj).PaymentMakerCheckerSave(FileName, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -191,11 +181,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The business layer takes an array, so the list is copied with ToArray.
-                        // The remote path passes the list itself.
-                        mResult = new BLL.bllMakerChecker(CurrentUserObj).PaymentCheckerMakerDelete(VouchrNumber.ToArray());
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -224,9 +210,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllAccuredBrok(CurrentUserObj).getAccruedrealized(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, tdStartdate, tdEnddate, tcDatacriteria, tcExchangeoperation, tnDifference, ref p_Error);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -255,11 +239,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The in-process method is UpdateOmgeoblock, while the service operation
-                        // is UpdateOmgeoBl.
-                        mResult = new BLL.bllInstitutionalsumm(CurrentUserObj).UpdateOmgeoblock(mList, tdTransactionDate, tnMenuUniqueID);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -284,11 +264,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The in-process method is getSearchClientlist. The service operation and
-                        // the completion event use the name GetsearchClient.
-                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).getSearchClientlist(tcFirmnumber, tcFiltercond, tcBranchFilter, tcSubstring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -313,11 +289,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The in-process method is GetMasterDetails. The service operation and the
-                        // completion event use the name Getmaster.
-                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).GetMasterDetails(tcMainstring, tcstring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -347,9 +319,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).GetDivAllocation(mList, tcScripcode, tdTransactiondt, tnRatepershare, tnDebitqtyforDiv, tlAllocatebyqty, tcScripxmlfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -380,11 +350,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The in-process method is JvExportforBenDiv, while the service operation
-                        // is ExportJVfordivallocation.
-                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).JvExportforBenDiv(tcXmlfilename, tcScripcode, tcScripname, tcJvnumber, tnUseseries, tcDebitaccode, tcExchCode, tcNarraion1, tcNarraion2, tcNarraion3, tcNarraion4, tcSeriscode, tcSeriestag, tdUpdatedt, tdJvDate, tnMarkDebitqty, tnRatepershare, tbBeneficiarydiv, lbScripimport, tcTdsaccount, tnTdsrate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -409,11 +375,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The in-process method is GetLastseriesnumber, while the service
-                        // operation is GetLastseriesno.
-                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).GetLastseriesnumber(tcSeriescode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -443,9 +405,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).GetDivPoolAllocation(tcScripcode, tdTransactiondt, tnRatepershare, tdEnddate, tcScripxmlfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -476,9 +436,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).GetLockstatus(tdJvdate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -507,9 +465,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllPOAPayin(CurrentUserObj).getcompaylist(tnAngleselection, tdTransaction, tcMainstring, tcSubstring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -543,9 +499,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.DayToDay.Demat_Stock_Transfer.bllJvForReversalFinance(CurrentUserObj).GetJvForReversalFinance(tcStartJvnumber, tcEndJvnumber, tdTransactiondate, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, ref vFileDetail);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -576,9 +530,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllPOAPayin(CurrentUserObj).POAPayinDetails(TranDate, tcOption);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();

@@ -23,9 +23,7 @@ namespace FenraTo.DayToDayProxy {
                     // When TwoTier is set, the business layer runs in this process under
                     // CurrentUserObj. Otherwise a fresh service client is made for this one call,
                     // so calls never share a channel.
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllCashEquivalents(this.CurrentUserObj).getCompanyDetails(tcMainstring);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getCompanyDetails(tcMainstring);
@@ -69,9 +67,7 @@ namespace FenraTo.DayToDayProxy {
                 try {
                     // The local path and the remote path share the same argument order. Keep them
                     // in step when adding a parameter.
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllInstutionalXLSConfirmation(this.CurrentUserObj).InstXLSGetClient(tcClientFilter, tdTransactiondate, tnAnglselection, tcContractselfilter, tcCashclientfilter, tcfoclientfilter);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.InstXLSGetClient(tcClientFilter, tdTransactiondate, tnAnglselection, tcContractselfilter, tcCashclientfilter, tcfoclientfilter);
@@ -109,9 +105,7 @@ namespace FenraTo.DayToDayProxy {
                 // the error before reading the list.
                 System.Collections.Generic.List<Model.clsZipFile> mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllInstutionalXLSConfirmation(this.CurrentUserObj).Instexcelreport(vFIISelected, tdTransactiondate, tnAnglselection, tcContractselfilter, tcFamilyfilter, tcCashclientfilter, tcfoclientfilter, tcFromEmailId, tcSubject, tcEmailBody, tlSendMail, ClubExcel, tcToEmailId);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.Instexcelreport(vFIISelected, tdTransactiondate, tnAnglselection, tcContractselfilter, tcFamilyfilter, tcCashclientfilter, tcfoclientfilter, tcFromEmailId, tcSubject, tcEmailBody, tlSendMail, ClubExcel, tcToEmailId);
@@ -145,9 +139,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllInstutionalXLSConfirmation(this.CurrentUserObj).getFIIXLSFamilyMaster(lcSearchstring, lcSubString);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getFIIXLSFamilyMaster(lcSearchstring, lcSubString);
@@ -181,9 +173,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllSmsCharges(this.CurrentUserObj).getMasterDtls();
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getSmsMasterDtls();
@@ -216,9 +206,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllSmsCharges(this.CurrentUserObj).getSmsClientDtls(tcMainString);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getSmsClientDtls(tcMainString);
@@ -252,9 +240,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllSmsCharges(this.CurrentUserObj).GenerateSmsCharges(tdJournaldate, tcSpecialjv, tcSeriescode, tcExchangecode, tcBooktypecode, tnSettlement, tcCreditAccount, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tnFilegeneration);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.GenerateSmsCharges(tdJournaldate, tcSpecialjv, tcSeriescode, tcExchangecode, tcBooktypecode, tnSettlement, tcCreditAccount, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tnFilegeneration);
@@ -288,9 +274,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllNbfcLetters(this.CurrentUserObj).GetFirmNumber();
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.GetFirmNUmber();
@@ -323,9 +307,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).getNBFCtoSecuritiesDetails();
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getNBFCtoSecuritiesDetails();
@@ -358,9 +340,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).getNBFCtoSecuritiesDetailsFilter(firm);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getNBFCtoSecuritiesDetailsFilter(firm);
@@ -394,9 +374,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).GetNBFCtoSecuritybll(nbfc);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.GetNBFCtoSecurity(nbfc);
@@ -436,9 +414,7 @@ namespace FenraTo.DayToDayProxy {
                     // Many adjacent parameters share a type (strings, doubles, longs, ints). Both
                     // calls must keep this exact order, or values land in the wrong fields without
                     // a compile error.
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).InsertNBFCtoSecuritybll(icimportfile, icnbfcfile, icsecuritiesfile, icfiledirectory, icnbfcvoucherseries, icnbfcexchange, innbfcvoucherno, idnbfcvoucherdate, icnbfccashbank, icnbfcchequenumber, icnbfcnarrationline1, icnbfcnarrationline2, icnbfcnarrationline3, icnbfcnarrationline4, icsecuritiesfirmnumber, icsecuritiesvoucherseries, icsecuritiesexchange, insecuritiesvoucherno, idsecuritiesvoucherdate, icsecuritiescashbank, icsecuritiesnarrationline1, icsecuritiesnarrationline2, icsecuritiesnarrationline3, icsecuritiesnarrationline4, icexportbankformat, icnbfcshortcode, icnbfcbankaccountnumber, icnbfcbankbranch, icsecuritiesbankaccountnumber, icnbfctransfer, NNbfcBreakupValue, NNbfcMinimumBalance, tcOption, tnPurpose, tnautomarkbankreco);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.insertNBFCtoSecurity(icimportfile, icnbfcfile, icsecuritiesfile, icfiledirectory, icnbfcvoucherseries, icnbfcexchange, innbfcvoucherno, idnbfcvoucherdate, icnbfccashbank, icnbfcchequenumber, icnbfcnarrationline1, icnbfcnarrationline2, icnbfcnarrationline3, icnbfcnarrationline4, icsecuritiesfirmnumber, icsecuritiesvoucherseries, icsecuritiesexchange, insecuritiesvoucherno, idsecuritiesvoucherdate, icsecuritiescashbank, icsecuritiesnarrationline1, icsecuritiesnarrationline2, icsecuritiesnarrationline3, icsecuritiesnarrationline4, icexportbankformat, icnbfcshortcode, icnbfcbankaccountnumber, icnbfcbankbranch, icsecuritiesbankaccountnumber, icnbfctransfer, NNbfcBreakupValue, NNbfcMinimumBalance, tcOption, tnPurpose, tnautomarkbankreco);
@@ -476,10 +452,7 @@ namespace FenraTo.DayToDayProxy {
                 string chequeno = string.Empty;
                 double cashamount = 0d;
                 try {
-                    if (this.TwoTier) {
-                        // The local layer fills chequeno and cashamount by ref.
-                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).showDD(tcAccounttype, tcCashbankcode, tcSeriescode, tnVoucherno, ref chequeno, ref cashamount);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         // The remote proxy returns the same two values as out parameters, placed
@@ -519,9 +492,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllAuditBranchMaster(this.CurrentUserObj).getAuditReceiptRequest(tdStartdate, tdEnddate, tcOperator, tnEntireOperator);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.AuditReceiptRequest(tdStartdate, tdEnddate, tcOperator, tnEntireOperator);
@@ -555,9 +526,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllReceiptRequest(this.CurrentUserObj).ChangeDeliveryStatus(FileName);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.ChangeDeliveryStatus(FileName);
@@ -591,9 +560,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.BLLDefaulterTag(this.CurrentUserObj).getClientdefaulter(dtTrDate);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getClientdefaulter(dtTrDate);
@@ -627,9 +594,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.BLLDefaulterTag(this.CurrentUserObj).updateDefTag(lstDefaulter);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.updateDefTag(lstDefaulter);
@@ -663,9 +628,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.BLLShortMarginClient(this.CurrentUserObj).getShortMarginCli(ldStartDate, ldEndDate);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getShortMarginCli(ldStartDate, ldEndDate);

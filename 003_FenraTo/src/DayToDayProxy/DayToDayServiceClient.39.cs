@@ -24,9 +24,7 @@ namespace FenraTo.DayToDayProxy {
                     // remote day-to-day service. Both branches must take the same arguments in the
                     // same order, or the two modes will give different results.
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllPOAtoBen(base.CurrentUserObj).Poabenformula(tnDatasessionid, tnAngleselection, tdTransactiondate, tdEffectivedate, tdFinupto, tnIgnoreamount, tcDematsettlementfilter, tcBackend, tnDisplayledgerbalances, tnClearbalance, tnIgnorefirmnumber, tcFirmfilter, tnIncludefobal, tcBranchFilter, tcDematdetails, tnIncludemargin, tcCashsettlementfilter, tnHaircut, tnIgnorevalfactor, tcXmlFile, tdPoadate, tnTransfermodeclearance, tdSpandate, tnIgnoreSebimtf);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         // A new service client is made for each call and is never closed or kept,
                         // so no channel state carries over from one call to the next.
@@ -70,9 +68,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        new BLL.bllPOAtoBen(base.CurrentUserObj).setPoastkupdate(tcPoaxmlfile, tdPoadate, tcPledgeeDpcode, tcPledgeeDpid, tcMarginreqfile, tcMachineIP, tcEntryDoneAt, tdExecutiondate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         // In three-tier mode the service operation is named PoatoBenSave rather
@@ -108,12 +104,7 @@ namespace FenraTo.DayToDayProxy {
                 p_OutputType = string.Empty;
                 try {
                     if (base.TwoTier)
-                    {
-                        // The local business method returns the output type through a ref
-                        // parameter, while the service proxy returns it as an out parameter placed
-                        // first. Each argument list must keep its own order.
-                        mResult = new BLL.bllPOAPayin(base.CurrentUserObj).getDospoatomarketinstruction(tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getDospoatomarketinstruction(out p_OutputType, tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename);
@@ -148,9 +139,7 @@ namespace FenraTo.DayToDayProxy {
                 p_OutputType = string.Empty;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllPOAtoBen(base.CurrentUserObj).getDospoatobeninstruction(tcdwFilename, tdPoadate, tcDpid, tcDepository, tdExecutiondate, tcBendpcode, tnFileType, tncopies, tcfilename, tnExtraLine, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         // The out parameter comes first in the service signature, and tnExtraLine
@@ -182,9 +171,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllInsertShareIOdetails(base.CurrentUserObj).getScripwisedetails(ScripCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getScripwisedetails(ScripCode);
@@ -214,9 +201,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllInsertShareIOdetails(base.CurrentUserObj).SaveInsertPhysical(listDistinctiveDet, param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.SaveInsertPhysical(listDistinctiveDet, param);
@@ -246,9 +231,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllScripWiseDematDetails(base.CurrentUserObj).getSharesDematDetails(param, tnAngleSelction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getSharesDematDetails(param, tnAngleSelction);
@@ -279,11 +262,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        // The leading "" fills the first parameter of the business method, which
-                        // has no counterpart in the service call.
-                        mResult = new BLL.bllScripWiseDematDetails(base.CurrentUserObj).InsertScripData("", fileName, tcExchange, tcSettlement, tdTransactionDate, tnUniqueMenuID);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.InsertScripData(fileName, tcExchange, tcSettlement, tdTransactionDate, tnUniqueMenuID);
@@ -314,12 +293,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        // The local path fills an array by ref and then copies it into a new list.
-                        // The remote path fills the list directly through an out parameter.
-                        mResult = new BLL.bllScripWiseDematDetails(base.CurrentUserObj).CheckRole(ref RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         // On a failed call RoleButton keeps whatever value it had before, and that
@@ -354,9 +328,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllScripWiseDematDetails(base.CurrentUserObj).CheckSettlement(SelectedBseEXchItem);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.CheckSettlement(SelectedBseEXchItem);
@@ -387,10 +359,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllOpeningStock(base.CurrentUserObj).CheckRoleOpeningBooks(ref RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.CheckRoleOpeningBooks(out RoleButton);
@@ -420,9 +389,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllOpeningStock(base.CurrentUserObj).getOpeningStockdetails(param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getOpeningStockdetails(param);
@@ -452,9 +419,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllOpeningStock(base.CurrentUserObj).savePortfolio(listdeleteditems, listscrip, param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.savePortfolio(listdeleteditems, listscrip, param);
@@ -483,9 +448,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllOpeningStock(base.CurrentUserObj).SearchCashCompanyMaster(lcSubString);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.SearchCashCompanyMaster(lcSubString);
@@ -514,9 +477,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllInternalCloseOut(base.CurrentUserObj).getInternalCloseOutDetails(param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getInternalCloseOutDetails(param);
@@ -545,9 +506,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllInternalCloseOut(base.CurrentUserObj).SaveinternalCloseOut(listinternalCloseOut, param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.SaveinternalCloseOut(listinternalCloseOut, param);
@@ -576,9 +535,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllNBFCtoPOA(base.CurrentUserObj).getNBFCtoPOAdetails(param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getNBFCtoPOAdetails(param);
@@ -607,9 +564,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllNBFCtoPOA(base.CurrentUserObj).SaveNBFCtoPOA(fileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.SaveNBFCtoPOA(fileName);
@@ -639,9 +594,7 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    {
-                        mResult = new BLL.bllBuyInReversal(base.CurrentUserObj).GetBuyInData(param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getBuyInBookType(param);

@@ -32,10 +32,7 @@ namespace FenraTo.DayToDayProxy {
                     // directly, false goes through the service. The two paths must return the same
                     // shape, because the event args cannot tell them apart.
                     if (this.TwoTier)
-                    {
-                        BLL.bllBuyInReversal innerProxy = new BLL.bllBuyInReversal(CurrentUserObj);
-                        mResult = innerProxy.SaveBuyinReversal(listBuyinRev, param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A fresh client is made on each call, so no channel state is shared
@@ -73,10 +70,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllNBFCtoPOA innerProxy = new BLL.bllNBFCtoPOA(CurrentUserObj);
-                        mResult = innerProxy.getBentoBendetails(filterBranchcode, param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -106,10 +100,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllNBFCtoPOA innerProxy = new BLL.bllNBFCtoPOA(CurrentUserObj);
-                        mResult = innerProxy.SaveBentoBen(fileName, tlProductwiseentry);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -139,16 +130,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllCustodialMarkUnmark innerProxy = new BLL.bllCustodialMarkUnmark(CurrentUserObj);
-                        // The local BLL hands back an array through out RoleButtonArrey, while the
-                        // remote call hands back RoleButton directly. The list is rebuilt here so
-                        // both paths give the handler the same type.
-                        mResult = innerProxy.getCustodialMarkupdetails(param, out RoleButtonArrey);
-                        // Copying into a new List means later changes to the array do not reach
-                        // the list that is reported.
-                        RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -176,10 +158,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllCustodialMarkUnmark innerProxy = new BLL.bllCustodialMarkUnmark(CurrentUserObj);
-                        mResult = innerProxy.SaveCustodialMark(listMarkUnmark, param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -208,10 +187,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllMakerCheckerClearance innerProxy = new BLL.bllMakerCheckerClearance(CurrentUserObj);
-                        mResult = innerProxy.getJVCheckerMakerData(param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -241,10 +217,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllMakerCheckerClearance innerProxy = new BLL.bllMakerCheckerClearance(CurrentUserObj);
-                        mResult = innerProxy.InsertMakerChecker(indeleteanswer, icjvdetail);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -274,10 +247,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
-                        mResult = innerProxy.getpledgeSummaryDetails(param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -307,10 +277,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
-                        mResult = innerProxy.SavepledgeSummaryDetails(fileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -340,10 +307,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
-                        mResult = innerProxy.SavePledgeResponce(fileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -372,10 +336,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
-                        mResult = innerProxy.GetPledgeDetails(tcoption);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -404,10 +365,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
-                        mResult = innerProxy.getUnpledgeReqDetails(param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -436,10 +394,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
-                        mResult = innerProxy.UpdateUnpledgerequest(fileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -468,10 +423,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllInsertStockTransfer innerProxy = new BLL.bllInsertStockTransfer(CurrentUserObj);
-                        mResult = innerProxy.getInsertStockDetails(param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -501,10 +453,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllInsertStockTransfer innerProxy = new BLL.bllInsertStockTransfer(CurrentUserObj);
-                        mResult = innerProxy.SaveInsertStockDetails(lstInsertStockDetails, listallocategrid, param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -539,11 +488,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllTurnoverChargesRefund innerProxy = new BLL.bllTurnoverChargesRefund(CurrentUserObj);
-                        // The BLL takes its out parameters after param.
-                        mResult = innerProxy.ChequeBounceChargesDetails(param, out tcOutputfile, out lozip, out JvOutFile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -579,10 +524,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllTurnoverChargesRefund innerProxy = new BLL.bllTurnoverChargesRefund(CurrentUserObj);
-                        mResult = innerProxy.SaveChequeBounceChargesDetails(param, tcChequexmlfile, out JvOutFile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -614,15 +556,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllNBFCValuation innerProxy = new BLL.bllNBFCValuation(CurrentUserObj);
-                        // The local method is named RefreshNBFCVal, while the remote one is
-                        // RefreshNBFCValSc. Both feed the same completion event.
-                        mResult = innerProxy.RefreshNBFCVal(out RoleButtonArrey);
-                        // The array is converted to a List so the handler gets the same type as on
-                        // the remote path.
-                        RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -652,10 +586,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllNBFCValuation innerProxy = new BLL.bllNBFCValuation(CurrentUserObj);
-                        mResult = innerProxy.NBFCFile(XmlFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -685,10 +616,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllNBFCValuation innerProxy = new BLL.bllNBFCValuation(CurrentUserObj);
-                        mResult = innerProxy.getStrikePriceDtls(tcExchangeCode, tcBookType, tnSettlement, tcCompCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -719,11 +647,7 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllClientAngle innerProxy = new BLL.bllClientAngle(CurrentUserObj);
-                        // The two boolean flags come last. Swapping them would still compile.
-                        mResult = innerProxy.getClientAngle(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tcNotionalfilter, tlIncludebf, tlOptionsatprevclose);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();

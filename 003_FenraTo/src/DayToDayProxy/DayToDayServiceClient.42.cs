@@ -35,12 +35,7 @@ namespace FenraTo.DayToDayProxy
                     // a WCF client made by ServiceFactory. Both paths must fill the same three
                     // values so the event args look the same either way.
                     if (TwoTier)
-                    {
-                        // Locally the two messages are ref arguments placed after the inputs. The
-                        // service signature takes them as out parameters placed first, so the
-                        // argument order differs between the two branches.
-                        mResult = new BLL.bllDeliveryRequest(this.CurrentUserObj).getClient(ClientCode, BranchCode, OptionCalled, ref ClientExistMessage, ref TransDateCheck);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -82,9 +77,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDeliveryRequest(this.CurrentUserObj).getDPCodes(ClientCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -120,9 +113,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDeliveryRequest(this.CurrentUserObj).getDeliveryRequest(ClientCode, transactiondate, PanNumber, tnEntirerefno, tcReferencenumber);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -156,9 +147,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDeliveryRequest(this.CurrentUserObj).InsertUpdateDeliveryRequest(deliveryParameter, deliveryRequest);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -193,9 +182,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).getSecuritytoNBFC(nbfc);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -230,16 +217,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The local layer fills RoleButtonArrey by ref. Because it is an instance
-                        // field, every call on this instance shares it.
-                        mResult = new BLL.bllShortageAllocation(this.CurrentUserObj).getInterMktShort(SettlementFilter, Exchange, BookType, Settlement, ref this.RoleButtonArrey);
-
-                        // This builds a new list from the array so that RoleButton has one type on
-                        // both paths. On failure neither field is touched, and they keep the
-                        // values from the previous call.
-                        this.RoleButton = new List<string>(this.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -279,9 +257,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllShortageAllocation(this.CurrentUserObj).ExportIntMktShort(FileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -314,9 +290,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllNBFCValuation(this.CurrentUserObj).getSebiMtfSqrOff(tnProductcode, tcProducttype, tdTransactiondate, tdLedgerdate, tnOnlyproductcr, OptionName, tnMtfvalfactor, tnManualvalfactor, tdPreviousDt);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -349,9 +323,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllNBFCValuation(this.CurrentUserObj).setSebiMtfSqrOff(tcFileName, tcExchangecode, tcBooktypecode, tcExchangeOperation, tcBooktype, tcProducttype, tdTransactiondate, tnSettlement, tnProductcode, tcSqExchangecode, tcSqExchangeOperation);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -384,9 +356,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBeneficiaryDivAllocation(this.CurrentUserObj).getipoallocation(tnDatasessionid, tcExchangecode, tcBooktypecode, tnSettlement, tcDp29file, tdTransactiondate, tcBooktype, tcExchangeOperation, IsNsdl, IsDP28file);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -419,9 +389,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBeneficiaryDivAllocation(this.CurrentUserObj).saveipoalloc(tcExchcode, tcBooktypecode, tnSettlement, tcScripcode, tcXmlFile, tdTransactiondt, tnMarketrate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -454,9 +422,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExProcTurnbrokrestoremktproc(tcOption, tcxmlfile, tdTrandate, tnOptionpremiumcheck, tnIgnorecustodiantrad, tnManualoverride, tnOnlyInst, tcOptionType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -489,9 +455,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getProduct();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -524,9 +488,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).UpdateBulkbrokerage(tcXmlfilename, tdTransactiondate, tlProductchange, tnProductcode, tlCashSegment, tlClientcodechange, tcClientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -559,9 +521,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getBulkbrokeragedet(tcXmlfilename, tnBrokerage, tcBroktype, tcOptionname, tcBrokcode, tdTransactiondate, tlProductchange, tnProductcode, tlCashSegment, tlClientcodechange, tcClientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -593,9 +553,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getLotbrok(tcXmlfile, tnBrokerageamount);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -627,9 +585,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).setLotbrok(tcXmlfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -668,12 +624,7 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // Locally the two extra outputs are ref arguments placed between the
-                        // inputs. On the service they are out parameters placed first.
-                        mResult = new BLL.bllNBFCValuation(this.CurrentUserObj).NonEligibleScrips(tnProductcode, tcProducttype, tdTransactiondate, tcExchangecode, tcBooktype,
-                        tcBooktypecode, tnSettlement, tcExchangeOperation, ref tcOutputfile, tnOdinfile, ref vFileDetail);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();

@@ -94,7 +94,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).GetImportHairCut(tcFilename, tcExchange, tdTransactionDate, tnImpTZScrip, lcmainfilename, tnApprovedScrip, tnmutualver, inapplytopledgescrips);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -128,7 +128,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getExchangeMaster();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -162,7 +162,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).Ftodinvar(tcFilename, tcOperation, tnAddpercentage, tnAddVarToCurrent);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -197,7 +197,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.BLLPaymentImport(CurrentUserObj).PaymentImport(_Result, tcOptionName, ref nBatchNo, PayDetFileName, icmainfilename, tcPayxmlFile, tlReversepayment, tbFileterd);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -231,7 +231,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportBankMICR(CurrentUserObj).GetImportHairCut(tcFilename);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -265,7 +265,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).GetImportPhysicalClient(tcFilename, tcfirmname);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -299,7 +299,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).getOdinwebcontactlist(tcfirmnumber, tcContactfile, tcBlankemailaddress, tcBlankmobilenumber, tdDateofbirth, tnEntiredate, tdStartdate, tdEnddate);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -333,7 +333,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).getOdin2faexport(tcFirmnumber, tnEntiredate, tdStartdate, tdEnddate, tnVendornumber, tnLoginLevel);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -367,7 +367,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).getFirmforODIN();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -401,7 +401,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllPaymentReqImport(CurrentUserObj).getPaymentRequestImport(tcFilename, tnIgnorepay, lcmainfilename);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -435,7 +435,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).Bankmapping(tcFilename, tcFirmnumber, tcOdinResponsefile, tnIncludedormant, tcFormOption, tdStartdate, tdEnddate, tnOnlymodified);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -469,7 +469,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllClientUpdationMaster(CurrentUserObj).UpdateClientMaster(tcFileName, tcBulkUpdateOption, "");
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -503,7 +503,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getImpotSpiceReversal(tcFilename, tcOptionType, tcExchange, tcOperation, tcSegmentPer, tnSpanShot, tdTransDt);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -538,7 +538,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getDpDetails();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -574,7 +574,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                         mResult = new BLL.bllImportHairCut(CurrentUserObj).getPOARegistration(tcExchange, tcDpId, tcPOAId, tcSpicePOAFile, ref vFileDetail, tcOptionType, tcDDPIclient);
+                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -608,7 +608,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getRCBCLMaster();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -645,7 +645,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getRCBDLConversion(tcFilename, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcDepository, tcExchangeOperation, tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tcFiletoimport, ref vFileDetail, tdPayoutdate);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -683,9 +683,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getNSEPrnFile(tcFilename, tcExchangecode, 
-                            tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcExchangeOperation, tcFiletype, 
-                            tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tcCdslFiletoimport, tcNsdlFiletoImport, ref vFileDetail, tdPayoutdate);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -721,7 +719,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getARBDLConversion(tcFilename, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcDepository, tcExchangeOperation, tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tcFiletoimport, tdPayoutDate, ref vFileDetail);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -759,7 +757,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getNSESqOffConversion(tcFilename, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, ref tcFileimport, ref vFileDetail, tnIgnoreStt);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -794,7 +792,7 @@ namespace FenraTo.ImportProxy
                 {
                       ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).CheckTradeRole(strRoleName);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -829,7 +827,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getSeriesBankDetails();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -866,7 +864,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getExtBankFileInterface(tcFilename, tcSeries, tcBankcode, tcExchange, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tnAngleselection, tnIgnoreThirdpartychq, tcFiletype, tcBanktype, tnProductcode, tcFiletoimport, ref vFileDetail, tcMainFilename, tnAccountnumberpluscode, tnPurpose);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -903,7 +901,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getBenInformation(tdBenStkDate, tnAngleSelection, tcFiletoimport, tnBenexchange, tcFirmfilter, vOptionType, tcExchange, ref vFileDetail);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -939,7 +937,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getFirmMaster();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                            _ImportClient = ServiceFactory.CreateImportClient();
@@ -976,7 +974,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                      if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getArbitrageClients(tnAngleSelection, tdCloseoutdate, tcFohavingfilter, tcExchangecode, tcBooktypecode, tnSettlement);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                      else
                      {
                            _ImportClient = ServiceFactory.CreateImportClient();
@@ -1013,7 +1011,7 @@ namespace FenraTo.ImportProxy
                     ImportService _ImportClient;
 
                      if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getClearingMembers(tnSimplymergefile, tdCloseoutdate, tcExchangecode, tcBooktypecode, tnSettlement, tcPs03file, tcPs04file);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                      else
                      {
                              _ImportClient = ServiceFactory.CreateImportClient();
@@ -1050,7 +1048,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                       if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getFOBanScripExport(tcMarketfile, tcBannedfile, tcOperation, tdTransactiondate, ref vFileDetail);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                       else
                       {
                               _ImportClient = ServiceFactory.CreateImportClient();
@@ -1089,7 +1087,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                      if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).Omnenowderivativesbanned(tcMarketfile, tcBannedfile, tcOperation, ref tcBannedscrips, tdTransactiondate, ref tcUnbannedscrips, tlOmnesysfile, tcExchangecode, ref vFileDetail);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                           _ImportClient = ServiceFactory.CreateImportClient();
@@ -1126,7 +1124,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                      if (TwoTier)
-                         mResult = new BLL.bllImportHairCut(CurrentUserObj).getImportEKYC(vgetEKYCImport, tcModified, tcCalledFrom);
+                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                      else
                      {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -1161,7 +1159,7 @@ namespace FenraTo.ImportProxy
                     ImportService _ImportClient;
 
                      if (TwoTier)
-                         mResult= new BLL.bllLDClassLibrary(CurrentUserObj).GetRolesDetails(AddRole, EditRole, DeleteRole);
+                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                      else
                      {
                              _ImportClient = ServiceFactory.CreateImportClient();

@@ -18,9 +18,7 @@ namespace FenraTo.MISReportProxy {
                     // Otherwise the call goes through a fresh remote report service client. Both
                     // branches must return the same shape, because the completion event does not
                     // say which path produced it.
-                    if (TwoTier) {
-                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).SetClientRiskTemplate(RiskTemplateID, Risktemplatecode, RiskTemplateDetails, squareofftime, UserAction);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.SetClientRiskTemplate(RiskTemplateID, Risktemplatecode, RiskTemplateDetails, squareofftime, UserAction);
@@ -54,11 +52,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        // The local branch passes RoleButtonArrey by reference, while the remote
-                        // branch fills RoleButton through an out parameter.
-                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).GetRiskTemplateCode(ref RoleButtonArrey);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         // RoleButton is a field on this client instance, not a local, so the value
@@ -92,9 +86,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).GetRiskTemplateDetails();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.GetRiskTemplateDetails();
@@ -123,12 +115,7 @@ namespace FenraTo.MISReportProxy {
                 string mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        // Argument order must stay identical to the remote call below. Several
-                        // adjacent parameters are plain strings, so a swap would compile and
-                        // silently store filters in the wrong place.
-                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).SetClientRiskDetails(ClientCode, Risktemplatecode, RiskTemplateDetails, squareofftime, UserAction, tcBranchfilter, tcFamilyfilter, tcRegionfilter, tcZonalfilter, tcDealerfilter, tcSubfamilyfilter, tcIntroducerfilter, tcRelatioshipfilter, tcTeamleaderfilter, SaveFlag, tnIgnoreswprovider, filename);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.SetClientRiskDetails(ClientCode, Risktemplatecode, RiskTemplateDetails, squareofftime, UserAction, tcBranchfilter, tcFamilyfilter, tcRegionfilter, tcZonalfilter, tcDealerfilter, tcSubfamilyfilter, tcIntroducerfilter, tcRelatioshipfilter, tcTeamleaderfilter, SaveFlag, tnIgnoreswprovider, filename);
@@ -158,12 +145,7 @@ namespace FenraTo.MISReportProxy {
                 int count = 0;
 
                 try {
-                    if (TwoTier) {
-                        // Locally the count is a ref argument placed after AllRecords. The remote
-                        // signature below takes it as an out argument in first position. Each call
-                        // site must follow its own callee's order.
-                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).GetClientRiskDetails(RecordNum, AllRecords, ref count, RecAddClient);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.GetClientRiskDetails(out count, RecordNum, AllRecords, RecAddClient);
@@ -192,9 +174,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).GetClientRiskDetailsBrowse();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.GetClientRiskDetailsBrowse();
@@ -221,9 +201,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllBillFinancialDataCheck(CurrentUserObj).billplusfinance(dtStartDate, dtEndDate);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.billplusfinance(dtStartDate, dtEndDate);
@@ -250,9 +228,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllCashSegment(CurrentUserObj).GetStatusAndExchange(OptionName);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.GetStatusAndExchange(OptionName);
@@ -278,9 +254,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllOrderAssistCharges(CurrentUserObj).OrdAssistChrgDetails();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.OrdAssistChrgDetails();
@@ -307,9 +281,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllOrderAssistCharges(CurrentUserObj).getOrderAssistcharges(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getOrderAssistcharges(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
@@ -338,11 +310,7 @@ namespace FenraTo.MISReportProxy {
                 int lnAllowOtherIncome = 0;
 
                 try {
-                    if (TwoTier) {
-                        // Locally the flag comes back through a ref argument after the option
-                        // type. Remotely it is an out argument placed before it.
-                        mResult = new BLL.BLLCrossMonth(CurrentUserObj).getCrossMonthDetails(_OptionType, ref lnAllowOtherIncome);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getCrossMonthDetails(out lnAllowOtherIncome, _OptionType);
@@ -372,9 +340,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.BLLCrossMonth(CurrentUserObj).getCrossmonth(tnEntireDate, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tnPreviousyear, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tcProductFilter, tnInclstkprice, tcSorting, OptType);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getCrossmonth(tnEntireDate, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tnPreviousyear, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tcProductFilter, tnInclstkprice, tcSorting, OptType);
@@ -402,12 +368,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        // The local logic is named getExtraCharges while the remote operation is
-                        // getExtraLevies. Both receive the same twenty-four arguments in the same
-                        // order.
-                        mResult = new BLL.BLLCrossMonth(CurrentUserObj).getExtraCharges(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tnEntireproduct, tnProductcode);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getExtraLevies(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tnEntireproduct, tnProductcode);
@@ -435,11 +396,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        // The argument order must match the remote getExtraLeviesDosFile call
-                        // below, including the two bool header flags gcSetupDate and gcSetupTime.
-                        mResult = new BLL.BLLCrossMonth(CurrentUserObj).getExtraChargesDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, lcClientCode, lcClientName, OptionType, tnReportOutput, tnEntireproduct, tnProductcode, tcBookTypeName, lcReportType);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getExtraLeviesDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, lcClientCode, lcClientName, OptionType, tnReportOutput, tnEntireproduct, tnProductcode, tcBookTypeName, lcReportType);
@@ -467,12 +424,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) {
-                        // The local method is getCorssMonthDosFile and the remote one is
-                        // getCrossMonthDosFile. Both receive the same forty arguments in the same
-                        // order.
-                        mResult = new BLL.BLLCrossMonth(CurrentUserObj).getCorssMonthDosFile(tnEntireDate, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tnPreviousyear, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tcProductFilter, tnInclstkprice, p_XmlFileName, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, lcClientCode, lcClientName, OptionType, tnReportOutput);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getCrossMonthDosFile(tnEntireDate, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tnPreviousyear, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tcProductFilter, tnInclstkprice, p_XmlFileName, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, lcClientCode, lcClientName, OptionType, tnReportOutput);

@@ -50,10 +50,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new bllLDClassLibrary(CurrentUserObj).getAdvanceSelection();
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -80,9 +77,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new BLLGetTurnOver(CurrentUserObj).GetTurnover(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tcFirmFilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchFilter, tcDbfalias, tcTransactiontype, OptType, tcSorting, tcProductFilter, tnEntireProduct, tnIncludeotherincome, tnTopXnumber, tnMethodtype, tcClientCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -109,9 +104,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new BLLGetTurnOver(CurrentUserObj).getTurnOverDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, p_XmlFileName, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, tcFirmFilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchFilter, OptType, tnReportOutput, tcProductFilter, tnEntireProduct, tnIncludeotherincome, tnTopXnumber, tnMethodtype);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -137,9 +130,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new BLLDelChk(CurrentUserObj).DosDelChkFileCreation(cZipFileName, calledFor, tnCopies, CompName, tcOutputFilename, tcTransactionDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -166,9 +157,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new BLLDelChk(CurrentUserObj).getDeliverybrokeragecheck(tcSettlementfilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -195,9 +184,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new bllDuplicateID(CurrentUserObj).GetBranch(lcOption);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -224,9 +211,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new bllDuplicateID(CurrentUserObj).GetDuplicateIDDosFile( lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, tnAngleselection, tnDatasessionid, tcBackend,tcDbfalias, tcMainstring,tcSubstring,p_xmlfile,lctxtfilename,tncopies,lctelnofen,p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -253,9 +238,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new bllDuplicateID(CurrentUserObj).GetDuplicateID( lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, tnAngleselection, p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -282,9 +265,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new BLLUsedUnusedCheque(CurrentUserObj).getusedunusedchequedetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -311,9 +292,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new BLLUsedUnusedCheque(CurrentUserObj).getusedunusedDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -340,9 +319,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = Compressor.createZip(CsvFileName.Replace(".csv", ""), new string[] { bllBase.getDownloadPath() + CsvFileName });
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -369,9 +346,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new bllDebtCredtAgeing(CurrentUserObj).getMasterDetails(Option);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -400,10 +375,7 @@ namespace FenraTo.MISReportProxy {
                     string lcXmlFileName = string.Empty;
                     string tcSebiageingdate = string.Empty;
                     if (TwoTier)
-                    {
-                        Result = new bllDebtCredtAgeing(CurrentUserObj).getDebtCredtAnalysis(tnDatasessionid, tdTransactiondate, tcDatacriteria, tnTotaldays1, tnTotaldays2, tnTotaldays3, tcDbfalias, tnAngleselection, tnAmount, tcBackend, tnIgnorefirmnumber, tcMainstring, tcSubstring, tnTotaldays4, tnTotaldays5, tnTotaldays6, tnTotaldays7, tnTotaldays8, tnTotaldays9, tnTotaldays10, tnTotaldays11, tnTotaldays12, tdMarketDate, tdPoadate, tnAgeingasperLD, tcFirmfilter, tcActiveClients, ref p_Error, ref lcXmlFileName, ref RoleButtonArrey, ref tcSebiageingdate, tcColumnHeader, tnIncludepreviousyear);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -430,9 +402,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     string Result = null;
                     if (TwoTier)
-                    {
-                        Result = new bllDebtCredtAgeing(CurrentUserObj).DebtCrdtSave(p_Str, ref p_Error);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -487,9 +457,7 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    {
-                        Result = new bllAuditDailyHit(CurrentUserObj).SoftwareType();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();

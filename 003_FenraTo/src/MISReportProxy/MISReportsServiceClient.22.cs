@@ -25,9 +25,7 @@ namespace FenraTo.MISReportProxy {
                     // TwoTier selects where the query runs. When true, the business layer runs in
                     // this process with the current user object. When false, the same query goes
                     // through the remote service.
-                    if (owner.TwoTier) {
-                        result = new BLL.bllAuditDailyHit(CurrentUserObj).EntireMenuOperatorLoaded(dtFromDate, dtToDate, cSoftwareType, cFiredFrom);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         // A new service client is made for every call, so this remote request
                         // shares no channel state with the owner instance or with other requests.
@@ -62,9 +60,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.bllAuditDailyHit(CurrentUserObj).DailyHit(DailyHitParam);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getDailyHitData(DailyHitParam);
@@ -91,9 +87,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.bllExchOurComparision(CurrentUserObj).getExchOurCompareDetails();
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getExchCompInitialDetails();
@@ -119,9 +113,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.bllExchOurComparision(CurrentUserObj).ExchCompareDetails(ExchOurComparParam);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getExchourCompare(ExchOurComparParam);
@@ -147,9 +139,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.bllActualProLoss(CurrentUserObj).getActualProfitLoss(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmfilter, tdMarketdate);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getActualProfitLoss(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmfilter, tdMarketdate);
@@ -178,11 +168,7 @@ namespace FenraTo.MISReportProxy {
                 // null when the call fails before either branch assigns it.
                 string p_OutputType = string.Empty;
                 try {
-                    if (owner.TwoTier) {
-                        // The local business layer returns the output type through a ref
-                        // parameter. It therefore needs the initialized p_OutputType above.
-                        result = new BLL.bllActualProLoss(CurrentUserObj).getDosActualProfitLoss(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmfilter, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, tdMarketdate, ref p_OutputType);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         // The remote proxy puts the output type first, as an out parameter. The
@@ -217,11 +203,7 @@ namespace FenraTo.MISReportProxy {
                 // reported alongside the main result.
                 Model.clsZipFile loUccDetails = null;
                 try {
-                    if (owner.TwoTier) {
-                        // The local path fills loUccDetails through ref, while the remote path
-                        // below uses out. Both end up at index 1 of the event args.
-                        result = new BLL.bllAuditAcGeneralDtls(CurrentUserObj).getAuditAcGeneralDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, llCSVFile, ref loUccDetails);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getAuditAcGeneralDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, llCSVFile, out loUccDetails);
@@ -250,9 +232,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.bllAuditAcGeneralDtls(CurrentUserObj).getAuditMasterDtls();
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getAuditMasterDtls();
@@ -278,9 +258,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.BLLSimplyBuySell(CurrentUserObj).getBuySell(tdStartdate, tdEnddate, tdLedgerdate, Option);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getBuySell(tdStartdate, tdEnddate, tdLedgerdate, Option);
@@ -305,9 +283,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.BLLNetIncome(CurrentUserObj).getNetIncomeDetails();
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getNetIncomeDetails();
@@ -332,9 +308,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.BLLNetIncome(CurrentUserObj).getBranchIncome(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcFirmfilter);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getBranchIncome(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcFirmfilter);
@@ -359,9 +333,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.BLLAuditBrMismatch(CurrentUserObj).getAuditBranch();
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getAuditBranch();
@@ -388,11 +360,7 @@ namespace FenraTo.MISReportProxy {
                 // false, so subscribers must check Error to tell them apart.
                 bool result = false;
                 try {
-                    if (owner.TwoTier) {
-                        // Saves the branch mismatch data named by tcBrMisMatchFile. The completion
-                        // event carries only the boolean outcome.
-                        result = new BLL.BLLAuditBrMismatch(CurrentUserObj).SaveAuditBranch(tcBrMisMatchFile);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.SaveAuditBranch(tcBrMisMatchFile);
@@ -417,12 +385,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        // The local business method takes an extra string in fourth position,
-                        // which is passed as empty here. The remote operation below has no such
-                        // parameter, so both paths run with the same effective input.
-                        result = new BLL.BLLLienFund(CurrentUserObj).getLienFundTransfer(lnEntireDate, ldStartDate, ldEndDate, "", OptionName, MissingPan, tnAcrosssegment);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getLienFundTr(lnEntireDate, ldStartDate, ldEndDate, OptionName, MissingPan, tnAcrosssegment);
@@ -448,9 +411,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.BLLPercOfExchTurn(CurrentUserObj).getPercOfExchTurn(ldStartDate, ldEndDate, OptionName);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getPercOfExchTurn(ldStartDate, ldEndDate, OptionName);
@@ -476,9 +437,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.BLLBulkDeal(CurrentUserObj).getExchangeOfDate(tdTransactiondate);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getExchangeOfDate(tdTransactiondate);
@@ -503,9 +462,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.BLLBulkDeal(CurrentUserObj).getBulkdealdetails(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getBulkdealdetails(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring);
@@ -533,9 +490,7 @@ namespace FenraTo.MISReportProxy {
                 // holds the cause.
                 string result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.BLLBulkDeal(CurrentUserObj).BulkExport(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring, ldTranDate);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.BulkExport(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring, ldTranDate);
@@ -562,9 +517,7 @@ namespace FenraTo.MISReportProxy {
                 // throws.
                 string result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.BLLBulkDeal(CurrentUserObj).CreateBulkZip(FilePath);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.CreateBulkZip(FilePath);
@@ -590,9 +543,7 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) {
-                        result = new BLL.BLLOurGainCalc(CurrentUserObj).getOurGainCalc(ldStartDate, ldEndDate, lnReversal);
-                    }
+                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getOurGainCalc(ldStartDate, ldEndDate, lnReversal);

@@ -18,9 +18,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.BLLThirdPartyChq(this.CurrentUserObj).getThirdPartychequedetails(ldStartDate, ldEndDate, lnReversal);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // In three-tier mode a fresh client is made through ServiceFactory for
@@ -76,12 +74,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The direct business-layer call takes the file name by ref and two
-                        // further flags; the trailing false is passed only here and has no
-                        // counterpart on the remote call.
-                        mResult = new BLL.BLLDormantAcc(this.CurrentUserObj).getDormantaccountdetails(ldTranDate, tnTotaldays, tnIncludepreviousyear, OptionType, ref tcDormantAccfile, tldormant, false);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -121,11 +114,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The business-layer object is built per call with the current user, so
-                        // each request sees the user at the time the task runs.
-                        mResult = new BLL.BLLCliNonUsingSw(this.CurrentUserObj).getCriteriaDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -160,9 +149,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.BLLCliNonUsingSw(this.CurrentUserObj).getClientLevelnonusage(lnEntireBranch, lcBranchFilter, lnEntireZone, lcZoneFilter, lnEntireRegion, lcRegionFilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -197,9 +184,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.BLLPercOfBrInRs(this.CurrentUserObj).Clientpiecomparision(tdStartdate, tdEnddate, tnOnlypremium, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tdStartSettledate, tdEndSettledate, Option, tnTopclients, tcClientfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -232,9 +217,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.BLLPercOfBrInRs(this.CurrentUserObj).getAllCriDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -267,9 +250,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.BLLBookTypeTotTurn(this.CurrentUserObj).getProdForBookType();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -302,9 +283,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.BLLBookTypeTotTurn(this.CurrentUserObj).getExchForBooktype();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -338,9 +317,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.BLLBookTypeTotTurn(this.CurrentUserObj).getBooktypeTurn(tcExchBooktypeFilter, tnEntiredate, tdStartdate, tdEnddate, tnIgnorefirmnumber, tcFirmfilter, tnEntireproduct, tnProductcode, tnOptTurn, tcMainstring, tcSubstring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -373,9 +350,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllCWNonTradeDays(this.CurrentUserObj).getBranchCodeDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -409,9 +384,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllCWNonTradeDays(this.CurrentUserObj).GetNonTradeDays(lnEntiredate, ldStartdate, ldEnddate, lnEntirebranch, lcBranchcode, ldTodaydate, tnAcrosssegment);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -445,9 +418,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllClientOpeningDate(this.CurrentUserObj).GetClientOpeningDate(ldStartDate, ldEndDate, lcStatus, false);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -481,9 +452,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllCWNonTradeDays(this.CurrentUserObj).GetFranchiseeTurnover(lnEntiredate, ldStartdate, ldEnddate, lcExchangefilter, lnIncludePrevYear);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -516,9 +485,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllClientOpeningDate(this.CurrentUserObj).GetNavDetails(tdStartDate, tdEndDate, tnOnlyTdaybalance, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -554,9 +521,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllClientOpeningDate(this.CurrentUserObj).InsertNavDetails(lstNav);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -590,9 +555,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllBusinessIntel(this.CurrentUserObj).GetBusinessDetails(tdStartdate, tdEnddate, tnOrderamount);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -627,9 +590,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllBusinessIntel(this.CurrentUserObj).GetPldgeUnPledgeDetails(tdTransdate, tdMarketdate, tdSpandate, tnfundsrequire, tnIncludemargin, tnClearbal, tnExcludeShort, tcTplus2Date, tnUptoLedBal, tnfutureflag, tdFuturedate, tcPledgeCode, tnIncludeCreditor, tnUptoScripVal, tnIncludeCashmargin, tnIncludeExpPayout, tcDPCode, tcDpID, OptionName, tcNonSebiMTF, tnPoaProcess, tdPoadate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -666,9 +627,7 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllBusinessIntel(this.CurrentUserObj).SaveData(tdTransdate, tdMarketdate, tdSpandate, tnfundsrequire, tnIncludemargin, tnClearbal, tnExcludeShort, tcTplus2Date, tnUptoLedBal, tnBrFund, tnStockValue, tnfutureflag, tdFuturedate, tcPledgeCode, tnIncludeCreditor, tnUptoScripVal, tnIncludeCashmargin, tnIncludeExpPayout, tcDPCode, tcDpID, OptionName, tcNonSebiMTF, tnPoaProcess, tdPoadate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();

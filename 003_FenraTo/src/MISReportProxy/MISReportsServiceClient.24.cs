@@ -37,7 +37,7 @@ namespace FenraTo.MISReportProxy {
                         mResult = MISReportsClient.getClientDetails(FromDate, ToDate, OptionName);
                     }
                     else
-                        mResult = new BLL.bllInspOfBooks(this.CurrentUserObj).getClientDetails(FromDate, ToDate, OptionName);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 }
                 catch (Exception ex)
                 {
@@ -78,7 +78,7 @@ namespace FenraTo.MISReportProxy {
                         mResult = MISReportsClient.getAuditClBrok(param);
                     }
                     else
-                        mResult = new BLL.bllAuditClientBrokerage(this.CurrentUserObj).getAuditClBrok(param);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 }
                 catch (Exception ex)
                 {
@@ -107,7 +107,7 @@ namespace FenraTo.MISReportProxy {
                         mResult = MISReportsClient.getusername();
                     }
                     else
-                        mResult = new BLL.bllAuditClientBrokerage(this.CurrentUserObj).getusername();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 }
                 catch (Exception ex)
                 {
@@ -136,7 +136,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getTransBillDataCheckDetails(param);
                 }
                 else
-                    mResult = new BLL.bllTransBillDataCheck(this.CurrentUserObj).getTransBillDataCheckDetails(param);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -165,7 +165,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getclientbrokslabdtl(mClientBrokerageParam);
                 }
                 else
-                    mResult = new BLL.BLLClientBrokerageSlabDetail(this.CurrentUserObj).getclientbrokslabdtl(mClientBrokerageParam);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -194,7 +194,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditOffOrderEntry(tdAuditstartdate, tdAuditenddate, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditOffOrderDtls(tdAuditstartdate, tdAuditenddate, tcAccountcode, tnIgnoreacctopname);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -224,7 +224,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditClientMaster(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditClientMaster(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -253,7 +253,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditClientDtls(tnAngleselection, tcFilter);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditClientList(tnAngleselection, tcFilter);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -282,7 +282,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditSegActiveDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditSegActiveMaster(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -311,7 +311,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditPhyCertificate(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditPhyCertificate(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -341,7 +341,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditFirmBehaviour(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountcode);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditFirmBehaviour(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountcode);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -370,7 +370,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditFrontEndLimit(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditFrontEndLimit(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -401,7 +401,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditJournal(tdAuditstartdate, tdAuditenddate, tnOperator, tcOperatorCode, tnVoucher, tcVoucherFrom, tcVoucherTo, tnVoucherDate, tnSortingFilter, tcOperation);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditJournal(tdAuditstartdate, tdAuditenddate, tnOperator, tcOperatorCode, tnVoucher, tcVoucherFrom, tcVoucherTo, tnVoucherDate, tnSortingFilter, tcOperation);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -430,7 +430,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditClientDpAccounts(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditClientDpAccounts(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -461,7 +461,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditCashBank(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountFilter, tnIgnoreacctopname, tnAcctorOperator, tnVoucher, tcVoucherFrom, tcVoucherTo, tcOperation);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditCashBank(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountFilter, tnIgnoreacctopname, tnAcctorOperator, tnVoucher, tcVoucherFrom, tcVoucherTo, tcOperation);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -490,7 +490,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAntiMoneyLaundering(tdTransactionDate);
                 }
                 else
-                    mResult = new BLL.bllAntiMoneyLaundering(this.CurrentUserObj).getAntiMoneyLaundering(tdTransactionDate);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -519,7 +519,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditUserModification(tdAuditstartdate, tdAuditenddate);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditUserModification(tdAuditstartdate, tdAuditenddate);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -549,7 +549,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditUserLogon(tdAuditstartdate, tdAuditenddate, tcOperator);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditUserLogon(tdAuditstartdate, tdAuditenddate, tcOperator);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {
@@ -580,7 +580,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditDemat(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountFilter, tnIgnoreacctopname, tnAcctorOperator, tcExchangefilter, tcBooktypefilter, tcSettlementfilter, tcOperation);
                 }
                 else
-                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditDemat(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountFilter, tnIgnoreacctopname, tnAcctorOperator, tcExchangefilter, tcBooktypefilter, tcSettlementfilter, tcOperation);
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             }
             catch (Exception ex)
             {

@@ -56,9 +56,7 @@ namespace FenraTo.MISReportProxy {
                     // the call goes through a freshly created service client. Both branches must
                     // take the same arguments in the same order so the two modes give the same
                     // report.
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllActualProLoss(Client.CurrentUserObj).getInstitutionalMArketDiffr(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tnEntrireDate, tdStartdate, tdEnddate);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         // A new service client is created for every Run and is not kept on the
                         // call, so concurrent calls never share a channel.
@@ -139,9 +137,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllActualProLoss(Client.CurrentUserObj).BusinessVolume(tcExchangeString, tcProductString, tnEntrireDate, tdStartdate, tdEnddate);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.BusinessVolume(tcExchangeString, tcProductString, tnEntrireDate, tdStartdate, tdEnddate);
@@ -223,12 +219,7 @@ namespace FenraTo.MISReportProxy {
                 // null if the call throws.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (Client.TwoTier) {
-                        // The in-process layer takes the output type by ref, as the last argument.
-                        // The remote service returns it through out, as the first argument. Keep
-                        // both argument orders as they are when editing either call.
-                        completion.mResult = new BLL.bllActualProLoss(Client.CurrentUserObj).DosBusinessVolume(tnEntireexchange, tnEntireProduct, tcProductCode, tcProdDesc, tcExchangecode, tnEntrireDate, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, ref completion.p_OutputType);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // An out argument is written by the callee. If the service call throws,
@@ -299,9 +290,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllAuditAcGeneralDtls(Client.CurrentUserObj).getAuditCollateralDetails(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, tnCollType);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getAuditCollateralDetails(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, tnCollType);
@@ -373,11 +362,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // Uses the branch master audit layer, not the account audit layer used by
-                        // the other audit calls in this file.
-                        completion.mResult = new BLL.bllAuditBranchMaster(Client.CurrentUserObj).getAuditTransactionChanges(vAuditStartDate, vAuditEndDate, vOperator, vAccountFilter, vIgnoreAcctOpnName, vAcctorOperator, vExchangeFilter, vBookTypeFilter, vSettlementFilter, vOperation);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getAuditTransactionChanges(vAuditStartDate, vAuditEndDate, vOperator, vAccountFilter, vIgnoreAcctOpnName, vAcctorOperator, vExchangeFilter, vBookTypeFilter, vSettlementFilter, vOperation);
@@ -439,9 +424,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllAuditAcGeneralDtls(Client.CurrentUserObj).getAuditFatcaDetails(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getAuditFatcaDetails(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
@@ -502,9 +485,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllAuditAcGeneralDtls(Client.CurrentUserObj).getAuditJobbingDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tcOptionType);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getAuditJobbingDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tcOptionType);
@@ -566,9 +547,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllAuditAcGeneralDtls(Client.CurrentUserObj).getAuditDeliveryDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tcOptionType);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getAuditDeliveryDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tcOptionType);
@@ -653,11 +632,7 @@ namespace FenraTo.MISReportProxy {
                 // and so a failed call reports an empty name rather than null.
                 completion.tcXMLFileName = string.Empty;
                 try {
-                    if (Client.TwoTier) {
-                        // The in-process layer returns the file name by ref, as the last argument.
-                        // The remote service returns it by out, as the first argument.
-                        completion.mResult = new BLL.bllGraphicalRepresentation(Client.CurrentUserObj).getFirmTurnplusbrok(tnAngleselection, tnEntireExchange, tcExchangeCode, tnEntireBookType, tcBookTypeCode, tnStartSettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tcFirmFilter, tnEntireproduct, tcProductfilter, tnTurnonStrike, tcOptionType, ref completion.tcXMLFileName);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getFirmTurnplusbrok(out completion.tcXMLFileName, tnAngleselection, tnEntireExchange, tcExchangeCode, tnEntireBookType, tcBookTypeCode, tnStartSettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tcFirmFilter, tnEntireproduct, tcProductfilter, tnTurnonStrike, tcOptionType);
@@ -715,11 +690,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // The in-process method name begins with a lower-case "get", while the
-                        // service method begins with "Get". Each side is called by its own name.
-                        completion.mResult = new BLL.bllLDClassLibrary(Client.CurrentUserObj).getChartData(vFileName);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.GetChartData(vFileName);
@@ -771,11 +742,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // Branch operator profile requests are served in-process by the
-                        // pre-printed cheque setup layer.
-                        completion.mResult = new BLL.bllPrePrintedChqSetupWin(Client.CurrentUserObj).getBrOprProfileBasicDtls();
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getBrOprProfileBasicDtls();
@@ -829,15 +796,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // The in-process layer fills the client's role button array by ref. The
-                        // next line copies it into the list that the completion reports.
-                        completion.mResult = new BLL.bllPrePrintedChqSetupWin(Client.CurrentUserObj).getBranchOptProfile(tcOperator, ref Client.RoleButtonArrey);
-                        // The list is built from the array after the call returns. If the array is
-                        // null, the List constructor throws ArgumentNullException. That exception
-                        // is caught below and reported like any other failure.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // On the remote path the service assigns the client's role button list
@@ -896,11 +855,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // The parameter object is passed as it stands. Any change made to it
-                        // between the start of Run and this call is included.
-                        completion.mResult = new BLL.bllPrePrintedChqSetupWin(Client.CurrentUserObj).BranchOptProfileUpdate(vBranchOperatorProfileParam);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.BranchOptProfileUpdate(vBranchOperatorProfileParam);
@@ -957,11 +912,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // IT turnover and payment request calls are served in-process by the CTCL
-                        // terminal brokerage layer.
-                        completion.mResult = new BLL.BLLCTCLTerminalBrok(Client.CurrentUserObj).getITTurnoverReport(tdStartdate, tdEnddate, tcOptionType);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getITTurnoverReport(tdStartdate, tdEnddate, tcOptionType);
@@ -1030,11 +981,7 @@ namespace FenraTo.MISReportProxy {
                 // path has a defined value, and so a failed call reports an empty string.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (Client.TwoTier) {
-                        // The in-process layer takes the output type by ref, as the last argument.
-                        // The remote service takes it by out, as the first argument.
-                        completion.mResult = new BLL.BLLCTCLTerminalBrok(Client.CurrentUserObj).DosITTurnover(tdStartdate, tdEnddate, tnFileType, tnCopies, tcFilename, tcOptionType, tcReportOutput, ref completion.p_OutputType);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.DosITTurnover(out completion.p_OutputType, tdStartdate, tdEnddate, tnFileType, tnCopies, tcFilename, tcOptionType, tcReportOutput);
@@ -1093,9 +1040,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.BLLCTCLTerminalBrok(Client.CurrentUserObj).getChangePymtReqStatus(tdStartdate, tdEnddate);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getChangePymtReqStatus(tdStartdate, tdEnddate);
@@ -1155,11 +1100,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // Both paths take the error text by ref, so any text set before Run
-                        // reaches the callee as input.
-                        completion.mResult = new BLL.BLLCTCLTerminalBrok(Client.CurrentUserObj).SaveChangePymtReqStatus(p_Str, ref p_Error);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.SaveChangePymtReqStatus(p_Str, ref p_Error);
@@ -1214,11 +1155,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // Client risk requests are served in-process by the client risk template
-                        // layer.
-                        completion.mResult = new BLL.bllClientRiskTemplate(Client.CurrentUserObj).getClientriskData(RecAddClient, tnIgnoreswprovider);
-                    }
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getClientriskData(RecAddClient, tnIgnoreswprovider);

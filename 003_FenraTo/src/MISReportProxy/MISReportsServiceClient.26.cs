@@ -29,9 +29,7 @@ namespace FenraTo.MISReportProxy {
                 // a raw thread would end the process, so errors are handed to the completion event
                 // instead.
                 try {
-			  if (this.TwoTier) {
-                mResult = new BLL.bllClientRiskTemplate(this.CurrentUserObj).GetFilterData(tnignoreswprov);
-            }
+			  if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.GetFilterData(tnignoreswprov);
@@ -68,9 +66,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-			  if (this.TwoTier) {
-                mResult = new BLL.bllClientOpeningDate(this.CurrentUserObj).GetProbablespanDetails(tdStartdate, tdEndDate);
-            }
+			  if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.GetProbablespanDetails(tdStartdate, tdEndDate);
@@ -104,12 +100,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile tcOutputfile = null;
                 
                 try {
-                    if (this.TwoTier) {
-                        // The local business layer fills the second file through a ref parameter.
-                        // The service proxy below returns it through an out parameter placed
-                        // first.
-                        mResult = new BLL.BLLDuplicateEntryReports(this.CurrentUserObj).getAFLFileExport(tdTransactionDate, tdFinancialDate, tcSegmenttype, tcFileName, ref tcOutputfile);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsService client = ServiceFactory.CreateMISReportsClient();
                         // In the generated proxy the out parameter comes before the inputs, so the
@@ -145,9 +136,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-			  if (this.TwoTier) {
-                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditMFNotional(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
-            }
+			  if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditMFNotional(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
@@ -173,9 +162,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-			  if (this.TwoTier) {
-                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditTerminalBrok(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode);
-            }
+			  if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditTerminalBrok(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode);
@@ -205,9 +192,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditStateDtls(tdAuditstartdate, tdAuditenddate, tcAccountcode);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditStateDetails(tdAuditstartdate, tdAuditenddate, tcAccountcode);
@@ -233,9 +218,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditBenMaster(tdAuditstartdate, tdAuditenddate, tcAccountcode);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditBenMaster(tdAuditstartdate, tdAuditenddate, tcAccountcode);
@@ -261,9 +244,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditLockTable(tdAuditstartdate, tdAuditenddate, tcAccountcode);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditLockTable(tdAuditstartdate, tdAuditenddate, tcAccountcode);
@@ -289,9 +270,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditOpeningBal(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
-            }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditOpeningBal(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
@@ -317,9 +296,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditHavala(tdAuditstartdate, tdAuditenddate, tcAccountcode);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditHavala(tdAuditstartdate, tdAuditenddate, tcAccountcode);
@@ -345,9 +322,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditBillSum(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
-            }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditBillSum(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
@@ -373,9 +348,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditNoDelivery(tdAuditstartdate, tdAuditenddate, tcAccountcode);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditNoDelivery(tdAuditstartdate, tdAuditenddate, tcAccountcode);
@@ -404,9 +377,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getHrtBlockAudit(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, OptionType);
-            }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getHrtBlockAudit(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, OptionType);
@@ -432,9 +403,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllEmailLogReg(this.CurrentUserObj).getEmailregister(vmodSMSDetailReportparam);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getEmailregister(vmodSMSDetailReportparam);
@@ -463,9 +432,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).InsertEmailLog(filePath, fileName);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.InsertEmailLog(filePath, fileName);
@@ -497,9 +464,7 @@ namespace FenraTo.MISReportProxy {
                 string p_opType = string.Empty;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllEmailLogReg(this.CurrentUserObj).dosEmailLogReg(vmodSMSDetailReportparam, ref p_opType);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 // As with the other proxy calls, the out value is the first argument.
@@ -532,9 +497,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllBusinessIntel(this.CurrentUserObj).getPledgeCode();
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getPledgeCode();
@@ -562,11 +525,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile tcOutputfile = null ;
                 
                 try {
-				if (this.TwoTier) {
-                // As in getAFLFileExportAsync, the local call uses ref and the proxy call uses a
-                // leading out.
-                mResult = new BLL.BLLDuplicateEntryReports(this.CurrentUserObj).getomnyfileexp(tdTransactionDate, tdFinancialDate, tcSegmenttype, tcFileName, ref tcOutputfile);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getomnyfileexp(out tcOutputfile, tdTransactionDate, tdFinancialDate, tcSegmenttype, tcFileName);
@@ -598,9 +557,7 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllStockLimit(this.CurrentUserObj).getInspBookofAccounts(tdStartDate, tdEndDate,PreFinancialYear);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getInspBookofAccounts(tdStartDate, tdEndDate,PreFinancialYear);
@@ -634,9 +591,7 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile vFileDetail= null;
                 
                 try {
-				if (this.TwoTier) {
-                mResult = new BLL.bllStockLimit(this.CurrentUserObj).ExportInspBookofAccounts(_listBookAc, ref tcBookAcfile, ref vFileDetail);
-            }
+				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 // Two out values come first in the proxy call, in the same order as the two ref

@@ -29,9 +29,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if ((this.atjs.TwoTier == true)) {
-                        completion.mResult = new BLL.bllClientOpeningDate(this.atjs.CurrentUserObj).GetRMClientDetails(this.tcStatus, this.fileName);
-                    }
+                    if ((this.atjs.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client;
                         client = ServiceFactory.CreateMISReportsClient();
@@ -73,9 +71,7 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if ((this.atjw.TwoTier == true)) {
-                        completion.mResult = new BLL.bllClientOpeningDate(this.atjw.CurrentUserObj).getDormantSuspensionDetail(this.DormantSuspansionParam);
-                    }
+                    if ((this.atjw.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MISReportsServiceClient client;
                         client = ServiceFactory.CreateMISReportsClient();

@@ -54,9 +54,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllCashBankLOGreg(this.CurrentUserObj).UpdateProcessCashbankLog(selectItem, BancrecoYN, nchkEntNarr, loNarration1, loNarration2, loNarration3, loNarration4, NPRODUCTCODE, PickupSearies, ref LcFileNamePath);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -89,9 +87,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllCashBankLOGreg(this.CurrentUserObj).getCashBankLOGReport(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -123,10 +119,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getJournalRegister(tcOptionType, ref this.RoleButtonArrey);
-                        this.RoleButton = new System.Collections.Generic.List<string>();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -158,9 +151,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getJVSeries(tcMainstring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -191,9 +182,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getJournalvoucherRefresh(tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, PreFinancialYear);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -225,9 +214,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getDosReportJournalvoucher(tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -259,9 +246,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllCashBankChkrMaker(this.CurrentUserObj).getCashBankChkrMakerDeatils();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -292,9 +277,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllCashBankChkrMaker(this.CurrentUserObj).getCashbankcheckermakerRefresh(tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, PreFinancialYear);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -326,9 +309,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllCashBankChkrMaker(this.CurrentUserObj).getDosCashbankcheckermaker(tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnFileType, tncopies, tcfilename, tcVouchertyp, PreFinancialYear, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -361,9 +342,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllImportDPCDetails(this.CurrentUserObj).GetImportDPCDetails(tcFilename, tcOptionName, tcExch, tdDateTime, ref BadFile, tcMainFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -397,9 +376,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllClientWiseDPCSummary(this.CurrentUserObj).ClientDPCSummary(tdStartdate, tdEnddate, tnDatasessionid, tnCreditInterest, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tnChargeabove, ref cFileName, ref CsvFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -432,9 +409,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllClientWiseDPCSummary(this.CurrentUserObj).getClientList();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -466,9 +441,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllClientWiseDPCSummary(this.CurrentUserObj).ImportJvProcess(vJvImportparam, ref SaveFile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -500,9 +473,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.BLLNCDClientBen(this.CurrentUserObj).getNCDClientBen();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -533,9 +504,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).GetImportMarginStatement(tcFilename, tcOptionName, tdTransactionDate, lstMarginOption, tdBenDPID, strSegment, strExchange, iIsMutual, lcmainfilename);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -566,9 +535,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllNotionalProfitLossSummary(this.CurrentUserObj).getNotionalProfitLossSummary(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();

@@ -36,10 +36,7 @@ namespace FenraTo.MainReportProxy
                     // Both branches take the same arguments in the same order, so any signature
                     // change must be made on both sides.
                     if (TwoTier)
-                    {
-                        BLL.bllIntersettlementOrder myobj = new BLL.bllIntersettlementOrder(CurrentUserObj);
-                        mResult = myobj.getInterSettleDelivery(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A new client comes from ServiceFactory on every call. The remote call is
@@ -85,10 +82,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllPostingHoldstockholiday myobj = new BLL.bllPostingHoldstockholiday(CurrentUserObj);
-                        mResult = myobj.SaveAutoholdtransfer(tcXmlFilename, tdTransactiondate, tbtransferholdtoBen, tdExecutiondate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -124,10 +118,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllIntersettlementOrder myobj = new BLL.bllIntersettlementOrder(CurrentUserObj);
-                        mResult = myobj.Intersettlementinstruction(tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdExecutiondate, tcDematLesssettlementfilter, tnCdslGrossPayin, tnNsdlGrosspayin, tnBenTransfer, tnPoaTransfer);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -161,10 +152,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllFoTradeconfirmation myobj = new BLL.bllFoTradeconfirmation(CurrentUserObj);
-                        mResult = myobj.FoTradeconfirmation(tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcTradefile, tcBooktype, tcExchangeOperation);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -197,10 +185,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.BLLScriptmasterMiscellaneous myobj = new BLL.BLLScriptmasterMiscellaneous(CurrentUserObj);
-                        mResult = myobj.ImportInactScrip(tcFilename, tcExch);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -234,10 +219,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllTurnoverBudget myobj = new BLL.bllTurnoverBudget(CurrentUserObj);
-                        mResult = myobj.getBudgetDetails(Param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -271,10 +253,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllTurnoverBudget myobj = new BLL.bllTurnoverBudget(CurrentUserObj);
-                        mResult = myobj.SaveBudget(tcFilename, inapplybudget, icstartmonth);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -308,10 +287,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.BLLBreakupAutoDemat myobj = new BLL.BLLBreakupAutoDemat(CurrentUserObj);
-                        mResult = myobj.SaveAutointersettleinst(_Param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -344,10 +320,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllMutualFund myobj = new BLL.bllMutualFund(CurrentUserObj);
-                        mResult = myobj.getMutFundNotRegister();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -381,10 +354,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.BLLScripMaster myobj = new BLL.BLLScripMaster(CurrentUserObj);
-                        mResult = myobj.ImportPTSTInfo(tcFilename, tdTransactionDate, lstMarginOption);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -418,10 +388,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllPostingAutoSubscriptionCharges myobj = new BLL.bllPostingAutoSubscriptionCharges(CurrentUserObj);
-                        mResult = myobj.Subscriptionchargesstatus(tdTransactiondate, tdStartdate, tdEnddate, tdMarketdate, tcOptiontyp, tnOnlyError, tnAddmethod, tcSelection);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -455,10 +422,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.BLLBreakupSEBIExep myobj = new BLL.BLLBreakupSEBIExep(CurrentUserObj);
-                        mResult = myobj.SaveSebiExcep(_Param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -492,10 +456,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllContractControl myobj = new BLL.bllContractControl(CurrentUserObj);
-                        mResult = myobj.Sebimtfctrl(_Param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -528,10 +489,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllContractControl myobj = new BLL.bllContractControl(CurrentUserObj);
-                        mResult = myobj.SEBIMTF_Malphodo(_Param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -564,10 +522,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllContractControl myobj = new BLL.bllContractControl(CurrentUserObj);
-                        mResult = myobj.SEBIMTF_MalphodoExport(_Param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -604,10 +559,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllContractControl myobj = new BLL.bllContractControl(CurrentUserObj);
-                        mResult = myobj.Sebimtfctrlbreakup(_Param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -642,10 +594,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
-                        mResult = myobj.getprintingchrgdet(tdStartdate, tdEnddate, tcCgstchargecode, tcSgstchargecode, tcIgstchargecode, tcUgstchargecode, tcExchangecode, tcBooktypecode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -679,10 +628,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
-                        mResult = myobj.updateprintingchqdet(tcxmlfilename, tcJvseriescode, tcDebitac, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tdJvdate, tcExchcode, tcBooktype, tcCgstchargecode, tcSgstchargecode, tcIgstchargecode, tcUgstchargecode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -714,10 +660,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
-                        mResult = myobj.getPrintingChargesMaster();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -750,10 +693,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
-                        mResult = myobj.InsertPrintingCharges(tcClientCode, tcReportCode, tdDateofPrint, tnNoofCopies);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -786,10 +726,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.BLLcreatejvformat myobj = new BLL.BLLcreatejvformat(CurrentUserObj);
-                        mResult = myobj.createjvformat(mList2, tcxmlfilename, tcFilepath, tcJvseriescode, tcDebitac, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tdJvdate, tnAmmount);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -823,10 +760,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.BLLSebiMTFshortfall myobj = new BLL.BLLSebiMTFshortfall(CurrentUserObj);
-                        mResult = myobj.SaveSebiMTFshortfall(tcXmlfile, dtTrandate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -863,10 +797,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllPositionSquareOff myobj = new BLL.bllPositionSquareOff(CurrentUserObj);
-                        mResult = myobj.getproduct();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -901,10 +832,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllElearning myobj = new BLL.bllElearning(CurrentUserObj);
-                        mResult = myobj.jvforReversalfin(tcXmlfile, tdTransactiondate, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcDebitac, tnSebimtfproduct);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -938,10 +866,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.BLLPOAInstructionInMatur myobj = new BLL.BLLPOAInstructionInMatur(CurrentUserObj);
-                        mResult = myobj.getPoaInstructions(tcXmlfile, tcFilepath, tdTransactiondate, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcDebitac);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -973,10 +898,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
-                        mResult = myobj.GetExchangeDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1009,10 +931,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllexbill myobj = new BLL.bllexbill(CurrentUserObj);
-                        mResult = myobj.Bloombergcode();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1045,10 +964,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllPositionNetOffsetSplit myobj = new BLL.bllPositionNetOffsetSplit(CurrentUserObj);
-                        mResult = myobj.cashplusfonetoutstandingposition(_param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1082,10 +998,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
-                        mResult = myobj.getSubFinClientlisttable(tdStartDate, tdEndDate, tcClientCode, tcClientcodefilter, lstCliImp, PreFinancialYear, tcProductfilter, tnVirtualLedger, tnPrintonlybounced, tnPrintonlyFailures, tdTransactiondate, tnIgnoreeconfirm, lcDownloadDir);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1118,10 +1031,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllStateSuperSaver myobj = new BLL.bllStateSuperSaver(CurrentUserObj);
-                        mResult = myobj.getSYDALIASuperSaver(tnSelection, tdStartdt, tdEnddt);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1154,10 +1064,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
-                        mResult = myobj.GetVoucherSignature(vVoucherNO);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1190,10 +1097,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.BLLExportImportExcel myobj = new BLL.BLLExportImportExcel(CurrentUserObj);
-                        mResult = myobj.ExportBankAccBal(tdTransactiondate, tcXmlFile, tccircularid, tcDocpath, tcoptiontype, cscripcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1226,10 +1130,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllOnlineReports myobj = new BLL.bllOnlineReports(CurrentUserObj);
-                        mResult = myobj.getPreFinancialYear(tcOption);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1262,10 +1163,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllCreateSignature myobj = new BLL.bllCreateSignature(CurrentUserObj);
-                        mResult = myobj.SaveActiveflag(lcFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1298,10 +1196,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
-                        mResult = myobj.GetRolesDetails(AddRole, EditRole, DeleteRole);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();

@@ -23,10 +23,7 @@ namespace FenraTo.MainReportProxy {
                     // true, the business layer runs in this process under CurrentUserObj.
                     // Otherwise the call goes through a service client.
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllSMS objbllSMS = new BLL.bllSMS(this.CurrentUserObj);
-                        objbllSMS.SendEmailBll(_EmailParam);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // Each call gets its own client from the factory, so calls running at the
@@ -70,10 +67,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllFinanceScreen objbllFinanceScreen = new BLL.bllFinanceScreen(this.CurrentUserObj);
-                        result = objbllFinanceScreen.GetFinancialReportNameBll(objFinanceFilterCriteria, objFinanceGridCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -108,10 +102,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllConfirmStatement objConfirmStatement = new BLL.bllConfirmStatement(this.CurrentUserObj);
-                        result = objConfirmStatement.getConfirmStatementDosFile(ClientCode, objNotionalPrfLossFilterCriteria, objConfirmStateFilterCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -143,10 +134,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllNotionalProfitLossDer objNotionalProfitLossDer = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj);
-                        result = objNotionalProfitLossDer.GetConfirmReportNameBll(objNotionalProfitLoss);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -190,11 +178,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllClientBillZoom objbllClientBillZoom = new BLL.bllClientBillZoom(this.CurrentUserObj);
-                        // The business layer takes the out values after the inputs.
-                        result = objbllClientBillZoom.Olebilldisplay(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tnIgnoreexchange, tlJustdownload, tlFullscripname, tcClientcode, tcOperationtype, tcFirmValue, out BillZoomTotalDr, out BillZoomTotalCr, out BillZoomTotalNet, out BookTypeName, out SettlementDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -237,10 +221,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllStockReg objbllStockReg = new BLL.bllStockReg(this.CurrentUserObj);
-                        result = objbllStockReg.ClientList(lcFilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -271,10 +252,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllStockReg objbllStockReg = new BLL.bllStockReg(this.CurrentUserObj);
-                        result = objbllStockReg.DPIDMaster();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -306,10 +284,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllStockReg objbllStockReg = new BLL.bllStockReg(this.CurrentUserObj);
-                        result = objbllStockReg.BranchMaster();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -341,10 +316,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllStockReg objbllStockReg = new BLL.bllStockReg(this.CurrentUserObj);
-                        result = objbllStockReg.StockRegister();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -378,10 +350,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllPOABeneficiaryStock objPOABeneficiaryStock = new BLL.bllPOABeneficiaryStock(this.CurrentUserObj);
-                        result = objPOABeneficiaryStock.setPOAStockinTransit(poaStockintransit, out POAinTransitValue);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -417,10 +386,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
-                        result = objTransactionBook.Basket(tcExchgroupvallan, tcClientfilter, tdTransactiondate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -455,10 +421,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
-                        result = objTransactionBook.getDosBasket(tcFilename, tdTransactiondate, tnFileType, tncopies, tcfilename, OptionType, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -492,10 +455,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
-                        result = objTransactionBook.getTransactionDetails(tdTransactiondate, Optiontyp);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -529,10 +489,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
-                        result = objTransactionBook.getSaudaregisterRefresh(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, Option, tnZeroBrokerage, DtStartDate, DtEndDate, tlIgnoreDate, tcselection, tnIgnoreLMS, tnIgnoreNRI, tnIgnoreSEBIMTF, _SauRegParam);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -564,10 +521,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
-                        result = objTransactionBook.getDematregister(tcSettlementfilter, tcTransactiontype, tdStartdate, tdEnddate, tcScripfilter, tcClientfilter, IsZoom);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -600,10 +554,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
-                        result = objTransactionBook.getDosDematregister(tcSettlementfilter, tcTransactiontype, tdTransactiondate, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, tcScripfilter, tcClientfilter, IsZoom, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -636,10 +587,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
-                        result = objTransactionBook.getBrokerage(_Settlement, tdStartdate, tnAngleselection, tcTransactiontype);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -675,10 +623,7 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    {
-                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
-                        result = objTransactionBook.getDosSaudaregister(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, tnZeroBrokerage, out p_OutputType, tnOnlyError);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();

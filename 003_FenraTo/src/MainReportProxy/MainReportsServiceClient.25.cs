@@ -27,13 +27,7 @@ namespace FenraTo.MainReportProxy {
                     // arguments. Both paths must fill the same locals, because the event args are
                     // built from them either way.
                     if (TwoTier)
-                    {
-                        // The local layer hands the file name back by ref and the service hands it
-                        // back by out. Either way it lands in tcXmlfilename, which starts as
-                        // string.Empty so that a failed call still reports an empty name rather
-                        // than null.
-                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).PaymentBatchReInitilizaion(tnBatch, ref tcXmlfilename);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A fresh client comes from the factory on every call and is never closed
@@ -80,9 +74,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).SetPaymentBatchReInitilizaion(tcXmlfilename, tnBatch);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         p = ServiceFactory.CreateMainReportsClient();
@@ -119,9 +111,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).Chequeexport(lstDetailsFile, ref FilePath, ref vBatchResult);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -158,9 +148,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).createChequeZip(lstFiles);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -191,9 +179,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).getChequeDetails(ldStartDate, ldEndDate, lcMainString, lcOownCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -228,9 +214,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).Print(lst, tcLayout, tnIsPlainCheque, tnPrintBankDetails, tnPause, tcBankCode, p_OutputType, ctxtFileName, tnCopies, ref lcResult);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -263,9 +247,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLShareRegPhy(CurrentUserObj).getPhysicalregister(tdStartDate, tdEndDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -295,11 +277,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The margin, fund release, image and bounced record calls use
-                        // bllTransactionBook on the local path instead of BLLPaymentDetails.
-                        mResult = new BLL.bllTransactionBook(CurrentUserObj).getMargindetails(tdStartdate, tdEnddate, OptionTyp);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -335,9 +313,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllTransactionBook(CurrentUserObj).getDosMargin(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -368,13 +344,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // Locally this calls geFundSecurtiClient, while remotely it calls
-                        // getFundReleaseClient. The names differ but they take the same arguments.
-                        // IsRaiseException is only forwarded here; any exception that results is
-                        // still caught below and passed on in the event.
-                        mResult = new BLL.bllTransactionBook(CurrentUserObj).geFundSecurtiClient(tdTrandate, tdVoucherDate, tnBatchnumber, tcClientcode, tdEndDate, IsRaiseException);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -405,9 +375,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllTransactionBook(CurrentUserObj).getImageSEBI(tdTrandate, ClientCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -438,9 +406,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllTransactionBook(CurrentUserObj).getBouncedRecordsPDF(listsebi);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -470,11 +436,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The branch, client list and SMS calls use bllSMSDetailReport on the
-                        // local path.
-                        mResult = new BLL.bllSMSDetailReport(CurrentUserObj).getBranchCode(CalledFrom);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -505,11 +467,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The local method is getclientlist and the remote one is
-                        // getclientlistMainReport, and neither takes an argument besides the user.
-                        mResult = new BLL.bllSMSDetailReport(CurrentUserObj).getclientlist();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -540,9 +498,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllSMSDetailReport(CurrentUserObj).getSMSDetails(vmodSMSDetailReportparam);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -575,11 +531,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // Like getDosMargin, this passes back p_OutputType with the zip, in the
-                        // order mResult then p_OutputType.
-                        mResult = new BLL.bllSMSDetailReport(CurrentUserObj).DosSMSDetails(vmodSMSDetailReportparam, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -610,9 +562,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllContractRegister(CurrentUserObj).getZonalCompairDetail(tcoption);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -646,9 +596,7 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllContractRegister(CurrentUserObj).getbrokdatecompare(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();

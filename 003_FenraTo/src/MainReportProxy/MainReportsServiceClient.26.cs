@@ -14,9 +14,7 @@ namespace FenraTo.MainReportProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).getdosbrokdatecompare(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter, tnFileType, tncopies, tcfilename, OrderBy, ref p_OutputType);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.getdosbrokdatecompare(out p_OutputType, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter, tnFileType, tncopies, tcfilename, OrderBy);
@@ -40,9 +38,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tcPoaFirmnumber, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tcPoaFirmnumber, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance);
@@ -66,9 +62,7 @@ namespace FenraTo.MainReportProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).DosNbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tcPoaFirmnumber, tdPoadate, tdFinancedate, tdMarketdate, tnFileType, tncopies, tcfilename, OrderBy, ref p_OutputType, tnTransfermodeclearance);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.DosNbfcctrl(out p_OutputType, tnClearbalance, tnClearstocks, tcFirmFilter, tcPoaFirmnumber, tdPoadate, tdFinancedate, tdMarketdate, tnFileType, tncopies, tcfilename, OrderBy, tnTransfermodeclearance);
@@ -94,9 +88,7 @@ namespace FenraTo.MainReportProxy {
                 string tcOutputFile = string.Empty;
                 Model.clsZipFile vFileDetail = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllIVRMaster(this.CurrentUserObj).GetIvrMasterDetails(tcCommodityFirmFilter, ref tcOutputFile, ref vFileDetail);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.GetIvrMasterDetails(out tcOutputFile, out vFileDetail, tcCommodityFirmFilter);
@@ -121,9 +113,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).Dematreversal(tcInternalfilter, tcDematsettlementfilter, tcInternalcode, tdSettleTrDate, tdDematTrDate, tdPurcTrDate);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.Dematreversal(tcInternalfilter, tcDematsettlementfilter, tcInternalcode, tdSettleTrDate, tdDematTrDate, tdPurcTrDate);
@@ -146,9 +136,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).SaveDematreversal(tcXmlFilename, tdTransactiondate, tcInternalcode, tcRevExchange, tcReverseBooktype, tnRevSettlement);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.SaveDematreversal(tcXmlFilename, tdTransactiondate, tcInternalcode, tcRevExchange, tcReverseBooktype, tnRevSettlement);
@@ -171,9 +159,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).Provisionalauctiondr(tnDratleastavg, tcInternalsettlementfilter, tcCashsettlementfilter, tnMarkuppercentage, tdTransactiondate, tnApplystdrate, tnInternalshortage);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.Provisionalauctiondr(tnDratleastavg, tcInternalsettlementfilter, tcCashsettlementfilter, tnMarkuppercentage, tdTransactiondate, tnApplystdrate, tnInternalshortage);
@@ -196,9 +182,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).SaveProvauctiondr(tcXmlFilename, tcReversalbooktype, tnRevStockexchange, tdReversalDate);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.SaveProvauctiondr(tcXmlFilename, tcReversalbooktype, tnRevStockexchange, tdReversalDate);
@@ -221,9 +205,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllDigitallySignedReports(this.CurrentUserObj).getreportdetails();
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.getreportdetails();
@@ -246,9 +228,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllDigitallySignedReports(this.CurrentUserObj).getUserProfDownldLoctn();
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.getUserProfDownldLoctn();
@@ -271,9 +251,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 int mResult = 0;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllDigitallySignedReports(this.CurrentUserObj).CheckCommodityFirm();
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.CheckCommodityFirm();
@@ -296,9 +274,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllDigitallySignedReports(this.CurrentUserObj).CombineDatFilesServ(pdfStatuslist, RptLocation);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.CombineDatFilesServ(pdfStatuslist, RptLocation);
@@ -321,9 +297,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).GetOpenPositionLimit(tcOptionName, tcTransDate, tcExchange, tcFilename, tcFileName1, tcFileName2);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.OpenPositionLimit(tcOptionName, tcTransDate, tcExchange, tcFilename, tcFileName1, tcFileName2);
@@ -346,9 +320,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).getExchangeDetails(Option);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.GetExchange(Option);
@@ -371,9 +343,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).GetCALTATRAContract(tcExchangecode, tcBooktypecode, tnSettlement, tcScripmasterfile);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.GetCALTATRAContractSc(tcExchangecode, tcBooktypecode, tnSettlement, tcScripmasterfile);
@@ -396,9 +366,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllTransactionBook(this.CurrentUserObj).PoaTransfer(tcExchangecode, tcBooktypecode, tnSettlement, tcDematsettlementfilter, tdTransactiondate, tcDepository, tcOption);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.PoaTransfer(tcExchangecode, tcBooktypecode, tnSettlement, tcDematsettlementfilter, tdTransactiondate, tcDepository, tcOption);
@@ -421,9 +389,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllTransactionBook(this.CurrentUserObj).PoaTransferadd(tcInstructionxmlfile, tcOption);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.PoaTransferadd(tcInstructionxmlfile, tcOption);
@@ -446,9 +412,7 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).InsertDebarredEntiry(tcFilename, tcOptionName);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.InsertDebarredEntiry(tcFilename, tcOptionName);

@@ -27,9 +27,7 @@ namespace FenraTo.MainReportProxy {
                     // object, and no service client is created. In the other mode each call builds
                     // a fresh client from ServiceFactory. Both branches call the same operation
                     // with the same arguments, so the result is the same type either way.
-                    if (aorf.TwoTier) {
-                        completion.mResult = new BLL.bllImportMarginStatement(aorf.CurrentUserObj).getImportPinDtls(tcFilename, tcOptionName, lcmainfilename);
-                    } else {
+                    if (aorf.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         // A new client is created for every run, and it is not closed or disposed
                         // anywhere in this method.
                         serviceClient = ServiceFactory.CreateMainReportsClient();
@@ -97,9 +95,7 @@ namespace FenraTo.MainReportProxy {
                 try {
                     // TwoTier is read again on every run rather than cached, so a mode change on
                     // the client takes effect from the next call.
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).Autoholdsettlementinstruction(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange, tnIgnoreauction);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Autoholdsettlementinstruction(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange, tnIgnoreauction);
                     }
@@ -145,12 +141,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        // The local logic uses bllTransactionBook with lower-camel
-                        // getInterSettleDelivery, and the remote path calls the proxy method of
-                        // the same name.
-                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getInterSettleDelivery(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.getInterSettleDelivery(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange);
                     }
@@ -190,9 +181,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).SaveAutoholdtransfer(tcXmlFilename, tdTransactiondate, tbtransferholdtoBen, tdExecutiondate);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SaveAutoholdtransfer(tcXmlFilename, tdTransactiondate, tbtransferholdtoBen, tdExecutiondate);
                     }
@@ -237,9 +226,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).Intersettlementinstruction(tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdExecutiondate, tcDematLesssettlementfilter, tnCdslGrossPayin, tnNsdlGrosspayin, tnBenTransfer, tnPoaTransfer);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Intersettlementinstruction(tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdExecutiondate, tcDematLesssettlementfilter, tnCdslGrossPayin, tnNsdlGrosspayin, tnBenTransfer, tnPoaTransfer);
                     }
@@ -281,9 +268,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).FoTradeconfirmation(tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcTradefile, tcBooktype, tcExchangeOperation);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.FoTradeconfirmation(tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcTradefile, tcBooktype, tcExchangeOperation);
                     }
@@ -321,11 +306,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        // The local method name differs from the service name, so a rename on one
-                        // side does not carry over to the other.
-                        completion.mResult = new BLL.bllImportHairCut(client.CurrentUserObj).GetImportInactScrip(tcFilename, tcExch);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.ImportInactScrip(tcFilename, tcExch);
                     }
@@ -362,9 +343,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllJournalRegister(client.CurrentUserObj).getBudgetDetails(Param);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.getBudgetDetails(Param);
                     }
@@ -402,9 +381,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllJournalRegister(client.CurrentUserObj).SaveBudget(tcFilename, inapplybudget, icstartmonth);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SaveBudget(tcFilename, inapplybudget, icstartmonth);
                     }
@@ -440,9 +417,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).SaveAutointersettleinst(_Param);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SaveAutointersettleinst(_Param);
                     }
@@ -476,11 +451,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        // The local logic lives in bllPaymentDetail, unlike its neighbours,
-                        // although the remote call goes to the same reports service.
-                        completion.mResult = new BLL.bllPaymentDetail(client.CurrentUserObj).getMutFundNotRegister();
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.getMutFundNotRegister();
                     }
@@ -519,9 +490,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllImportMarginStatement(client.CurrentUserObj).ImportPTSTInfo(tcFilename, tdTransactionDate, lstMarginOption);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.ImportPTSTInfo(tcFilename, tdTransactionDate, lstMarginOption);
                     }
@@ -565,9 +534,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).Subscriptionchargesstatus(tdTransactiondate, tdStartdate, tdEnddate, tdMarketdate, tcOptiontyp, tnOnlyError, tnAddmethod, tcSelection);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Subscriptionchargesstatus(tdTransactiondate, tdStartdate, tdEnddate, tdMarketdate, tcOptiontyp, tnOnlyError, tnAddmethod, tcSelection);
                     }
@@ -603,9 +570,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).SaveSebiExcep(_Param);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SaveSebiExcep(_Param);
                     }
@@ -642,9 +607,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllContractRegister(client.CurrentUserObj).Sebimtfctrl(_Param);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Sebimtfctrl(_Param);
                     }
@@ -678,9 +641,7 @@ namespace FenraTo.MainReportProxy {
                 try {
                     // The local and remote method names use the SEBIMTF_ form, which differs from
                     // the class name.
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllContractRegister(client.CurrentUserObj).SEBIMTF_Malphodo(_Param);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SEBIMTF_Malphodo(_Param);
                     }
@@ -714,9 +675,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllContractRegister(client.CurrentUserObj).SEBIMTF_MalphodoExport(_Param);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SEBIMTF_MalphodoExport(_Param);
                     }
@@ -748,9 +707,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllContractRegister(client.CurrentUserObj).Sebimtfctrlbreakup(_Param);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Sebimtfctrlbreakup(_Param);
                     }
@@ -794,9 +751,7 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        completion.mResult = new BLL.bllPrintingcharges(client.CurrentUserObj).getPrintingChargesdet(tdStartdate, tdEnddate, tcCgstchargecode, tcSgstchargecode, tcIgstchargecode, tcUgstchargecode, tcExchangecode, tcBooktypecode);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.getprintingchrgdet(tdStartdate, tdEnddate, tcCgstchargecode, tcSgstchargecode, tcIgstchargecode, tcUgstchargecode, tcExchangecode, tcBooktypecode);
                     }

@@ -156,9 +156,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBankRecoSummary(CurrentUserObj).ExportExcBankAccBal(tdTransactiondate, tcXmlFile, tccircularid, tcDocpath, tcoptiontype, cscripcode, out excdownload);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient reportsClient = ServiceFactory.CreateMainReportsClient();

@@ -252,9 +252,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllBackOffice(this.CurrentUserObj).getReferenceMaster(tcClientCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -303,9 +301,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllSearchData(this.CurrentUserObj).getSeachDetail(lcfilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -358,9 +354,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).ClientMasterUpdate(FileName, UserAction, IsInstitutionMaster);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -411,9 +405,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getKRADetailsI(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -452,9 +444,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBrokerageDetails(RecordNo);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterService mMasterService = ServiceFactory.CreateMasterClient();
@@ -503,9 +493,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getKRADetailsII(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -557,9 +545,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBankandDpDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -611,9 +597,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getInstitutionParameterDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -667,9 +651,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getMinor(RecordNo, ref Clientcode, ref tcClientName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -722,9 +704,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBrokerageIDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -776,9 +756,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBrokerageIIDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -830,9 +808,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBrokerageIIIDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -884,9 +860,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getSmsUserDefineDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -938,9 +912,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getOtherDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -992,9 +964,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBillingDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -1046,9 +1016,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getRemissierDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -1100,9 +1068,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getExtraDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -1154,9 +1120,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getSegmentProductDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -1206,9 +1170,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getMasterDetails(_ChkCondition, "");
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -1258,9 +1220,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBenMasterDetail(cdpcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -1310,9 +1270,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getRemisser1Code(cBranchcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -1364,9 +1322,7 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getGroupingMaster(cBranchcode, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // WCF service call
@@ -1416,9 +1372,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier == true)
-                    {
-                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getGroupingDetails(RecordNo, ref Clientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterService mMasterService = ServiceFactory.CreateMasterClient();

@@ -228,10 +228,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 bool mResult = false;
                 try {
-                    if ((this.TwoTier == true)) {
-                        BLL.bllAppendInformation objbll = new BLL.bllAppendInformation(CurrentUserObj);
-                        mResult = objbll.CreateFirm(mAppendInformationSC);
-                    }
+                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.CreateFirm(mAppendInformationSC);
@@ -253,10 +250,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if ((this.TwoTier == true)) {
-                        BLL.bllAppendInformation objbll = new BLL.bllAppendInformation(CurrentUserObj);
-                        mResult = objbll.GetFirmList();
-                    }
+                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.GetFirmList();
@@ -278,10 +272,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if ((this.TwoTier == true)) {
-                        BLL.bllAppendInformation objbll = new BLL.bllAppendInformation(CurrentUserObj);
-                        mResult = objbll.SaveFirmList(mData);
-                    }
+                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.SaveFirmList(mData);
@@ -304,10 +295,7 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 string mResultStr = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) {
-                        BLL.bllExchangeParameterList objbll = new BLL.bllExchangeParameterList(CurrentUserObj);
-                        mResult = objbll.GetExchangeCode(ref mResultStr, tcOptionType, ref this.RoleButtonArrey);
-                    }
+                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.GetExchangeCode(out mResultStr, tcOptionType, out this.RoleButton);
@@ -329,10 +317,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if ((this.TwoTier == true)) {
-                        BLL.bllExchangeParameterList objbll = new BLL.bllExchangeParameterList(CurrentUserObj);
-                        mResult = objbll.getExchangeparameterchkmkr(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tcBackend, tcDbfalias, tcExchangecode, tcOperation, OptionCheck);
-                    }
+                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.getExchangeparameterchkmkr(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tcBackend, tcDbfalias, tcExchangecode, tcOperation, OptionCheck);
@@ -355,10 +340,7 @@ namespace FenraTo.MasterProxy {
                 string mResult = null;
                 string gMessage = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) {
-                        BLL.bllExchangeParameterList objbll = new BLL.bllExchangeParameterList(CurrentUserObj);
-                        mResult = objbll.SetExchangeParameter(vExchangeParameterList, ref gMessage);
-                    }
+                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.SetExchangeParameter(out gMessage, vExchangeParameterList);
@@ -381,10 +363,7 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 string mResultStr = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) {
-                        BLL.bllExchangeParameterCkrMkr objbll = new BLL.bllExchangeParameterCkrMkr(CurrentUserObj);
-                        mResult = objbll.GetExchangeParameterCode(vCriteria, ref mResultStr);
-                    }
+                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.GetExchangeParameterCode(out mResultStr, vCriteria);
@@ -407,10 +386,7 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 string mResultStr = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) {
-                        BLL.bllExchangeParameterCkrMkr objbll = new BLL.bllExchangeParameterCkrMkr(CurrentUserObj);
-                        mResult = objbll.GetExchangeParameterCkrMkr(vExchangecode, ref mResultStr);
-                    }
+                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.GetExchangeParameterCkrMkr(out mResultStr, vExchangecode);
@@ -433,10 +409,7 @@ namespace FenraTo.MasterProxy {
                 string mResult = null;
                 string gMessage = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) {
-                        BLL.bllExchangeParameterCkrMkr objbll = new BLL.bllExchangeParameterCkrMkr(CurrentUserObj);
-                        mResult = objbll.SetExchangeParameterCkrMkr(vExchangeParameterCkrMkrList, vCnvrtFlds_02YN, vCnvrtFlds_YN20, naspuniqueid, ref gMessage);
-                    }
+                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.SetExchangeParameterCkrMkr(out gMessage, vExchangeParameterCkrMkrList, vCnvrtFlds_02YN, vCnvrtFlds_YN20, naspuniqueid);
@@ -460,10 +433,7 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile vFileDetail = null;
                 string lcBrokerageOutputFilename = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) {
-                        BLL.bllFTBrokerageExport objbll = new BLL.bllFTBrokerageExport(CurrentUserObj);
-                        mResult = objbll.GetFTBrokerageExport(tdStartdate, tdEnddate, ref lcBrokerageOutputFilename, tnProducttype, ref vFileDetail);
-                    }
+                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.GetFTBrokerageExport(out lcBrokerageOutputFilename, out vFileDetail, tdStartdate, tdEnddate, tnProducttype);

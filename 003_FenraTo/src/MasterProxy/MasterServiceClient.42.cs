@@ -21,12 +21,7 @@ namespace FenraTo.MasterProxy {
                     // process with the current user. Otherwise a new master service client makes
                     // the remote call. Both paths must hand back the same result type.
                     if (TwoTier)
-                    {
-                        // The business-layer method takes the action before the copy count and
-                        // company name. The service method further down takes it last. Keep each
-                        // argument order matched to its own target when editing.
-                        mResult = new BLL.bllRiskProfileMaster(CurrentUserObj).getRiskProfileDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -65,12 +60,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // Both paths take the haircut values in the same order: the three B
-                        // levels, then the three A levels, then the user action. Swapping two of
-                        // these doubles would still compile and would store wrong levels.
-                        mResult = new BLL.bllRiskProfileMaster(CurrentUserObj).SetRiskProfile(RiskProfileCode,BHairCutlevel1,BHairCutlevel2,BHairCutlevel3,AHairCutlevel1,AHairCutlevel2,AHairCutlevel3,UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -102,16 +92,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // RoleButtonArrey and RoleButton are members of the class, not locals.
-                        // Every call that fills them overwrites the values another call left
-                        // there.
-                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).GetbllChqBookLoad(RecordNum,AllRecords,out count,out RoleButtonArrey);
-                        // The business layer returns an array, which is copied into a List here.
-                        // That way RoleButton has the same shape as the remote path, which fills
-                        // the list directly.
-                        RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -144,9 +125,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).getBankName();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -177,9 +156,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).GetChqBookDetails(param, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -210,9 +187,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).getWholeChequeBookbll(tcOptionType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -242,9 +217,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).getBankListSearch(str2);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient(); 
@@ -275,9 +248,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).getChequeDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -310,12 +281,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllSoftwareBehaviour(CurrentUserObj).CheckSwBehaviourRole(out RoleButtonArrey);
-                        // This mirrors the cheque book load: the array is copied into a List so
-                        // both paths give RoleButton the same type.
-                        RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -346,9 +312,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllSoftwareBehaviour(CurrentUserObj).GetSotwareBehaviour(RecordNum,AllRecords,out count);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -382,12 +346,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The argument order must match the business-layer method one for one.
-                        // That includes the second host, login and port group and the trailing
-                        // flags.
-                        mResult = new BLL.bllSoftwareBehaviour(CurrentUserObj).SetSoftwareBehaviour(PanCompulsory,  ThirdPartyCheque,  CheckDuplicateReceiptCheque,  CurrencyMinimum,  DerivativesMinimum,  IncDecMarketRate,  IncDecBrokerage,  IncDecNetrate,  HtmlPassword,  TurnBrokMinimum,  UsePanAsPassword,  InstitutionRateUpdate,  DisAllowCashInstrate,  DisAllowFoInstrate,  FlashZeroBrokerage,  BseAutoCustodian,  RunTurnForInstitution,  ClientExternalInterface,  RestrictAcctAccess,  ChkMakerReceiptAtho,  ChkMakerPaymentAtho,  StateStampCharges,  GraceOnRunning,  MaxBrokAllowed,  CheckerAllowDelete,  DratLeastAvg,  ProMarkUp,  IncludeBF,  PanConfirmation,  InclGlobBrok,  FoAllowNegative,  GenerateClientCode,  FinanceDrColorIndicator,  FinanceCrColorIndicator,  PanCategoryWise,  PrintReceiptVoucher,  PrintPaymentVoucher,  PrintJournalVoucher,  ChkMakerJournalAtho,  ExchangeLogoOptional,  GenerateFamilyCode,  HostName,  LoginUser,  LoginPassword,  PortNumber,  SplitSpanMVM,  IgnorePostingOfCharges,  IgnoreFirmName,  KycNumberOfDays,  CCMCheckerMaker,  DaysBeforeValidity,  RunSepForMut,  SMTPServer,  SMTPLoginName,  SMTPLoginPassword,  SMTPPortNumber,  UnrealizedCredit,  ContractAutoSequenceNumber,  UseInLDFTPTransfer,  GlobalBenToPoolChg,  OFFMarketChg,  IntSettleChg,  PANVerifAddr,  GlobalProductCharge,  Jvsegment,  nAllowOtherIncomeinmis,  HostName1,  LoginUser1,  LoginPassword1,  PortNumber1,  nTplus2ageing,  nTdspercentage,  dClientValidCutoffdate,  nCclposting,  nSPLCLICustodian,  Cqrcodeprovider,  nMultiDPOTP,  NMFSTTDISPLAY,  NGLOBALSUBPOSTING,  NRUNLOTFORINSTITUTION);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -419,9 +378,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).getExchangeSecurityCode();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -452,12 +409,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The business-layer method is named SetbllDerivativeMarketOpr, but its
-                        // arguments line up one to one with the service call below, with the user
-                        // action last.
-                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).SetbllDerivativeMarketOpr(icinternalcode, icscripname, icscripcode, icdemat, icinstrutype, inmultiplier, idexpirydate, infoperiod, iccashsearchcode, inbaseunit, icunitofmeasurement, icunitoftrading, intradeablelot, inpricenumerator, inpricedenominator, inGeneralnumerator, inGeneraldenominator, icBloombergcode, icCusipcode, icSeedolcode, icReuterscode, inCommodityT2T, icExcludeSTT, icExchstockdetail, inRssFee, inagricommodity, icnowcommoditygroup, inphysical, icshortscripname, icexchangetoken, icclearingcode,UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -488,9 +440,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).SearchDerivativeMarket(lcSearchstring, lcSubString);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -521,9 +471,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).FillBrowseDetailsExchanges(code);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();

@@ -40,9 +40,7 @@ namespace FenraTo.MasterProxy
                     // service. Both branches must return the same clsZipFile shape, because
                     // handlers do not know which path was used.
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).getbllDerivativeDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen, lcMainString, tnFileType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // Each call builds its own remote client from ServiceFactory, so
@@ -89,9 +87,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).getbllDerivativeSearch(lcFilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -129,9 +125,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).GetbllInstrumentName();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -167,9 +161,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllBankMaster(CurrentUserObj).getBankSearch(lcSearchFilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -206,13 +198,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {                            
-                        // The local layer returns the role buttons as an array in RoleButtonArrey.
-                        // The next line copies it into the RoleButton list, because the completion
-                        // arguments carry the list, not the array.
-                        mResult = new BLL.bllBankMaster(CurrentUserObj).GetNotesPrefix(RecordNum, AllRecords, tcOptionType, out count, out RoleButtonArrey);
-                        this.RoleButton = new List<string>(this.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -253,11 +239,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The seventeen arguments must stay in the same order as in the remote
-                        // call below, because both signatures take them positionally.
-                        mResult = new BLL.bllBankMaster(CurrentUserObj).SetBankMaster(Oowncode, Fibsacct, Address1, Address2, Address3, City, Pincode, AccountNoLength, RTGSBankName, PaymentMode, UserAction, CODINBANKCODE, CLIENCODE, NMAPPING, NDUALMAPPING, NATOMBANK, CATOMBANKCODE);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -293,12 +275,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllRTGSBankMaster(CurrentUserObj).GetRTGSBankMaster(RecordNum, AllRecords, tcOptionType, out count, out RoleButtonArrey);
-                        // The array is copied into the list so that both paths leave the same
-                        // field type for the completion arguments.
-                        this.RoleButton = new List<string>(this.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -333,10 +310,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The argument order matches the remote SetRTGSBankMaster call exactly.
-                        mResult = new BLL.bllRTGSBankMaster(CurrentUserObj).SetRTGSBankMaster(RTGSBankName, IFSCCode, Branch, City, State, RTGSBankAddress, MICRcode, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -380,9 +354,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllRTGSBankMaster(CurrentUserObj).getRTGSBankDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -424,11 +396,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The local path uses the RTGS business class's getBankSearch, while the
-                        // remote path calls getRTGSBankSearch. Both return the RTGS search result.
-                        mResult = new BLL.bllRTGSBankMaster(CurrentUserObj).getBankSearch(lcSearchFilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -465,11 +433,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllPaymentDetermination(CurrentUserObj).GetPaymentDetermination(RecordNum, AllRecords, tcOptionType, out count, out RoleButtonArrey);
-                        // The array is copied into the list that the completion arguments read.
-                        this.RoleButton = new List<string>(this.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -509,10 +473,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The local method keeps the interface's spelling of the name.
-                        mResult = new BLL.bllPaymentDetermination(CurrentUserObj).SetPaymentDetermiantion(BranchHOCode, BankCode, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -556,9 +517,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllPaymentDetermination(CurrentUserObj).getPaymentDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -599,9 +558,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllPaymentDetermination(CurrentUserObj).getPaymentSearch(lcSearchFilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -638,11 +595,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInvestorGroupMaster(CurrentUserObj).GetInvestorGroup(RecordNum, AllRecords, tcOptionType, out count, out RoleButtonArrey);
-                        // The array is copied into the list that the completion arguments read.
-                        this.RoleButton = new List<string>(this.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -677,10 +630,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The argument order must match the remote SetInvestorGroup call below.
-                        mResult = new BLL.bllInvestorGroupMaster(CurrentUserObj).SetInvestorGroup(InvestorGroupID, InvestorGroupName, Address, City, Pincode, State, Country, Telephone, Fax, EmailID, PanGir, Mobile, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -723,9 +673,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInvestorGroupMaster(CurrentUserObj).getInvestorDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -769,9 +717,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllExcWiseSetupParam(CurrentUserObj).GetExcWiseSetupParam(ExchangeCode, Operation);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();

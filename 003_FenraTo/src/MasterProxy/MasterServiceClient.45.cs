@@ -29,9 +29,7 @@ namespace FenraTo.MasterProxy
                     // otherwise a remote service client is created. Both branches must return the
                     // same shape so that handlers need not know which path ran.
                     if (TwoTier)
-                    {
-                        Result = new BLL.bllDebarredEntity(CurrentUserObj).UpdateDebarredEntity(strGridRows, vDebarredEntity);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A new service client is created for each call and is never closed or
@@ -82,9 +80,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDebarredEntity(CurrentUserObj).GetDebarredAccCriteria(searchCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -129,17 +125,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // RoleButtonArrey and RoleButton are instance members, not locals.
-                        // Concurrent calls on the same client can overwrite each other's role list
-                        // before the event is raised.
-                        mResult = new BLL.bllClientBankAccounts(CurrentUserObj).getClients(RecordNumber, 
-                        strClientCode, ref TotalCount, ref RoleButtonArrey);
-                        // The business layer fills an array by ref, and it is copied into a list
-                        // so the TwoTier path matches the remote path, which returns the list
-                        // directly through out.
-                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -180,9 +166,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientBankAccounts(CurrentUserObj).getClientBankDetails(strClientCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -223,9 +207,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        Result = new BLL.bllClientBankAccounts(CurrentUserObj).UpdateBankDetails(o, strGridRows);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -266,9 +248,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientBankAccounts(CurrentUserObj).getBankNames();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -312,14 +292,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The TwoTier method is named GetDpDetails, while the remote call is
-                        // GetDpMaster. Do not confuse it with getDpDetails further down, which
-                        // takes report arguments.
-                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpDetails(vRecordnumber,
-                        AllRecords, tcOptiontype, ref vCount, ref RoleButtonArrey);
-                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -361,9 +334,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        Result = new BLL.bllDpMaster(CurrentUserObj).UpdateDpMaster(vDpMaster, useraction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -400,9 +371,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpAccCriteria(searchCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -442,9 +411,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpLookupDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -485,9 +452,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetInternalCode(tcOptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -528,9 +493,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDpMaster(CurrentUserObj).getDpDetails(tcMainString, tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -571,11 +534,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllISINMaster(CurrentUserObj).GetISINMasterDetails(tcMainstring, 
-                        ref RoleButtonArrey);
-                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -621,11 +580,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllISINMaster(CurrentUserObj).GetDosISINMaster(tcfilename, ctxtAlphaSelFrom,
-                        ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType,
-                        redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -668,9 +623,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllISINMaster(CurrentUserObj).Getcompanylisttbl(tnAngleselection, tcMainstring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -711,9 +664,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        Result = new BLL.bllISINMaster(CurrentUserObj).ExProcISINMast(vGetProcISINMasterParam, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -753,10 +704,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllSlipBookMaster(CurrentUserObj).getslipbook(ref RoleButtonArrey);
-                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -799,10 +747,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllSlipBookMaster(CurrentUserObj).GetDosSlipMaster(ccboDepository, ccboDepositoryBooktype,
-                        tcfilename, tncopies, tnFileType, nchkentDepo, nchkentSliptype, tcFirmname, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -844,9 +789,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        Result = new BLL.bllSlipBookMaster(CurrentUserObj).ExProcSlipBookMast(vGetProcSlipBookExeParm, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -886,10 +829,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllVoucharSeriesMaster(CurrentUserObj).getVovSeriesMaster(ref RoleButtonArrey);
-                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -930,9 +870,7 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        Result = new BLL.bllVoucharSeriesMaster(CurrentUserObj).ExProcVovSeriesMast(vGetProcVovSeriesMastExeParm, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();

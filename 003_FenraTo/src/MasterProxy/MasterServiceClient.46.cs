@@ -23,9 +23,7 @@ namespace FenraTo.MasterProxy {
                     // appd.TwoTier chooses in-process business logic over the remote service. Both
                     // branches must fill mResult with the same type, so handlers do not care which
                     // path ran.
-                    if (appd.TwoTier) {
-                        completion.mResult = new BLL.bllVoucharSeriesMaster(appd.CurrentUserObj).getClientlisttable(lcBankcode);
-                    } else {
+                    if (appd.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getClientlisttable(lcBankcode);
                     }
@@ -76,12 +74,7 @@ namespace FenraTo.MasterProxy {
                     // by ref and then copied into a list. Remotely the list is filled directly
                     // through the out parameter. Both leave Client.RoleButton set for the
                     // completion event.
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllBranchCTCLlimit(Client.CurrentUserObj).getBranchCTCLimit(ref Client.RoleButtonArrey);
-                        // The copy into a List keeps RoleButton the same type on both paths.
-                        // Handlers always receive a list, never the raw array.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         // The out argument writes straight into the shared client field. The value
                         // is read back when the completion event is raised.
@@ -129,9 +122,7 @@ namespace FenraTo.MasterProxy {
                 try {
                     // Only the result is returned here. No role buttons are involved, so
                     // Client.RoleButton is left untouched.
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllBranchCTCLlimit(Client.CurrentUserObj).ExProcBranchCTCLimit(vGetProcBranchCTCLimit, UserAction);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcBranchCTCLimit(vGetProcBranchCTCLimit, UserAction);
                     }
@@ -171,12 +162,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllNEATreaminal(Client.CurrentUserObj).getNEATeminalreg(ref Client.RoleButtonArrey);
-                        // Copies the array filled by ref into a list, so two-tier callers get the
-                        // same shape as remote ones.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         // The remote path fills Client.RoleButton through the out parameter
                         // instead.
@@ -219,9 +205,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllNEATreaminal(Client.CurrentUserObj).ExProcNeatMast(vGetProcNeatParam, UserAction);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcNeatMast(vGetProcNeatParam, UserAction);
                     }
@@ -258,12 +242,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllNBFCPoaClientSlipBMast(Client.CurrentUserObj).getNBFCPoaClientSlipBookMaster(ref Client.RoleButtonArrey);
-                        // Copies the array filled by ref into the list field that the completion
-                        // event reads.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getNBFCPoaClientSlipBookMaster(out Client.RoleButton);
                     }
@@ -304,10 +283,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // Uses the same business object as the slip book master calls.
-                        completion.mResult = new BLL.bllNBFCPoaClientSlipBMast(Client.CurrentUserObj).getClientMaster(tcMainstring);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getClientMaster(tcMainstring);
                     }
@@ -346,9 +322,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllNBFCPoaClientSlipBMast(Client.CurrentUserObj).ExProcNbfcpoaSlipMast(vGetProcsNbfcpoaParam, UserAction);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcNbfcpoaSlipMast(vGetProcsNbfcpoaParam, UserAction);
                     }
@@ -386,12 +360,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllTradingmemberMaster(Client.CurrentUserObj).getTradingmemberMaster(ref Client.RoleButtonArrey);
-                        // Copies the array filled by ref into the list field, so both paths end
-                        // with a List.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getTradingmemberdetails(out Client.RoleButton);
                     }
@@ -432,9 +401,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllTradingmemberMaster(Client.CurrentUserObj).ExProcTradingmemberMast(vGetProcsTradingMemParam, UserAction);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcTradingmemberMast(vGetProcsTradingMemParam, UserAction);
                     }
@@ -472,9 +439,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllTradingmemberMaster(Client.CurrentUserObj).getTraidingClientDetails(tcMainstring);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getTraidingClientDetails(tcMainstring);
                     }
@@ -512,9 +477,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllSMSuseddefinedmesseage(Client.CurrentUserObj).getSMSUseddefinedmessage(OptionTyp);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getSMSUseddefinedmessage(OptionTyp);
                     }
@@ -554,9 +517,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllSMSuseddefinedmesseage(Client.CurrentUserObj).SMSuseddefinedSave(SaveFileName, OptTyp);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.SMSuseddefinedSave(SaveFileName, OptTyp);
                     }
@@ -593,12 +554,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllCustodian(Client.CurrentUserObj).getCustodian(ref Client.RoleButtonArrey);
-                        // Copies the array filled by ref into the list field that the completion
-                        // event reads.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getCustodian(out Client.RoleButton);
                     }
@@ -638,9 +594,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllCustodian(Client.CurrentUserObj).getClientList(tcMainstring);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getClientList(tcMainstring);
                     }
@@ -679,9 +633,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllCustodian(Client.CurrentUserObj).ExProcCustdionMast(vGetProcCustodianParam, UserAction);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcCustdionMast(vGetProcCustodianParam, UserAction);
                     }
@@ -718,12 +670,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllPoacategory(Client.CurrentUserObj).getPoacategory(ref Client.RoleButtonArrey);
-                        // Copies the array filled by ref into the list field, so both paths end
-                        // with a List.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getPoacategory(out Client.RoleButton);
                     }
@@ -764,9 +711,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllPoacategory(Client.CurrentUserObj).ExProcPoacatMast(vGetProcPoacatParam, UserAction);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcPoacatMast(vGetProcPoacatParam, UserAction);
                     }
@@ -805,12 +750,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllEmployerMaster(Client.CurrentUserObj).getEmployer(ref Client.RoleButtonArrey, tcUseraction);
-                        // Copies the array filled by ref into the list field that the completion
-                        // event reads.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getEmployer(out Client.RoleButton, tcUseraction);
                     }
@@ -851,9 +791,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllEmployerMaster(Client.CurrentUserObj).ExProcEmpMast(vGetProcEmpParam, UserAction);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcEmpMast(vGetProcEmpParam, UserAction);
                     }
@@ -890,12 +828,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllProspClientMast(Client.CurrentUserObj).getProspClientDetails(ref Client.RoleButtonArrey);
-                        // Copies the array filled by ref into the list field, so both paths end
-                        // with a List.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getProspClientDetails(out Client.RoleButton);
                     }
@@ -938,9 +871,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllProspClientMast(Client.CurrentUserObj).ExProcProsClientMast(vGetProcPrClientParam, UserAction);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcProsClientMast(vGetProcPrClientParam, UserAction);
                     }

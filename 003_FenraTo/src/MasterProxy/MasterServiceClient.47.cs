@@ -28,13 +28,7 @@ namespace FenraTo.MasterProxy {
                     // CurrentUserObj. Otherwise a fresh service client from ServiceFactory runs
                     // the call remotely.
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllCategoryMaster(CurrentUserObj).getCategoryDetails(Option, out RoleButtonArrey);
-                        // If the business layer leaves the array null, the List constructor throws
-                        // ArgumentNullException. The catch below then records it as the call's
-                        // error.
-                        RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A new client is created for each call; this instance is never used for
@@ -87,9 +81,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllCategoryMaster(CurrentUserObj).ExProcCategoryMast(vGetProcCategoryParam, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -129,12 +121,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The local path fills RoleButtonArrey, while the remote path below fills
-                        // RoleButton directly.
-                        mResult = new BLL.bllInstrumentMaster(CurrentUserObj).getInstrumentDetails(out RoleButtonArrey);
-                        RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -177,10 +164,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult=   new BLL.bllInstrumentMaster(CurrentUserObj).getDosInstMast(tcfilename, tncopies, tnFileType, tcFirmname, out p_OutputType);
-                              
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -223,10 +207,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllInstrumentMaster(CurrentUserObj).ExProcInstrumentMast(vGetProcsInstruMastParam, UserAction);
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -265,10 +246,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllNarrationMaster(CurrentUserObj).getNarrtionMasterDetails(out RoleButtonArrey);
-                        RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -308,9 +286,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllNarrationMaster(CurrentUserObj).ExProcNarrtionMast(vGetProcsNarrationMastParam, UserAction, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -351,10 +327,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllNarrationMaster(CurrentUserObj).getDosNarrMast(tcfilename, tncopies, tnFileType, tcFirmname, out p_OutputType);
-                        
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -399,12 +372,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllEmailFaxAutomate(CurrentUserObj).getEmailButtonEnDe(out RoleButtonArrey);
-                        RoleButton = new List<string>(RoleButtonArrey);
-
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // This list is replaced on the next line by the service's return value.
@@ -450,10 +418,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllEmailFaxAutomate(CurrentUserObj).getEmailFaxAutomate(tcMainstringClient);
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -494,10 +459,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllEmailFaxAutomate(CurrentUserObj).ClientEmailFaxSave(loemailfaxupdate, loemailfaxinsert, saveupdate, clientcode, UserAction);
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -543,10 +505,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllEmailFaxAutomate(CurrentUserObj).getEmailFaxAutomateGrid(tcMainstring, DosReport, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname, out p_OutputType);
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -589,9 +548,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllOpeningBalances(CurrentUserObj).getOpeningBalDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -633,10 +590,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllOpeningBalances(CurrentUserObj).getOpeningBalances(tcBranchcode, tcExchangecode, tcProductCode);
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -678,9 +632,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllOpeningBalances(CurrentUserObj).OpningBalSave(loOpBal, DrCREqual, ccboBranch, ccboExch, CSEGMENTPERMITTED, FinStartdate, tnProductcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -723,10 +675,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllOpeningBalances(CurrentUserObj).GetDosOpbalMaster(ccboExch, ccboBranch, tcfilename, tncopies, tnFileType, nchkentExch, nchkentBranch, tcFirmname, out p_OutputType);
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -768,14 +717,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        // The option type comes before the out array here. The remote call below
-                        // reverses this order.
-                        mResult = new BLL.bllSqOffCtclTerminal(CurrentUserObj).getSqOffCtclTerminalDetails(Optiontyp, out RoleButtonArrey);
-                        RoleButton = new List<string>(RoleButtonArrey);
-
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -815,10 +757,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllSqOffCtclTerminal(CurrentUserObj).ExProcSqOffTermMast(vGetProcSqOffTermParam, OptionTyp);
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -862,11 +801,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        mResult = new BLL.bllSetupParameters(CurrentUserObj).GetSetupParameters(RecordNum, AllRecords, out count, out RoleButtonArrey);
-                        RoleButton = new List<string>(RoleButtonArrey);
-
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();

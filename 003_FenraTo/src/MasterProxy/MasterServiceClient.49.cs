@@ -49,9 +49,7 @@ namespace FenraTo.MasterProxy {
                 // Only one branch runs. TwoTier calls the local business layer directly with the
                 // current user. Otherwise the same call goes through a new service client.
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllDirectClientMaster(this.owner.CurrentUserObj).GetDiectDPmaster(this.DPMainString);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         // A new client is created for each call instead of reusing this owner. The
                         // owner's channel is not used from the background thread.
@@ -114,9 +112,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllDirectClientMaster(this.owner.CurrentUserObj).GetMainClient(this.ClientMainString);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetMainClient(this.ClientMainString);
@@ -162,9 +158,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllDirectClientMaster(this.owner.CurrentUserObj).GetInstitutionalClient(this.ClientMainString);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetInstitutionalClient(this.ClientMainString);
@@ -212,11 +206,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        // UserAction is passed through unchanged. The business layer decides what
-                        // each action value does.
-                        completion.mResult = new BLL.bllDirectClientMaster(this.owner.CurrentUserObj).ExProcDirectClientMast(this.vGetProcsDirectclientParam, this.UserAction);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcDirectClientMast(this.vGetProcsDirectclientParam, this.UserAction);
@@ -293,12 +283,7 @@ namespace FenraTo.MasterProxy {
                 completion.mResult = null;
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (this.owner.TwoTier) {
-                        // The local layer fills p_OutputType by ref. The remote proxy returns it
-                        // as an out parameter placed first in the argument list. Both write
-                        // straight into the Completion field.
-                        completion.mResult = new BLL.bllDirectClientMaster(this.owner.CurrentUserObj).GetDosDirectClientMaster(this.tcfilename, this.ctxtAlphaSelFrom, this.ctxtAlphaSelTo, this.ctxtCompNamFrom, this.ctxtCompNamTo, this.UDSstr, this.tncopies, this.tnFileType, this.redAlpha, this.redRange, this.redUds, this.chkEntAcc, this.chkAlphaSel, this.tcFirmname, ref completion.p_OutputType);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // Out parameters come before the inputs on the remote signature, which is
@@ -365,15 +350,7 @@ namespace FenraTo.MasterProxy {
                 // count.
                 completion.vCount = 0;
                 try {
-                    if (this.owner.TwoTier) {
-                        // Role buttons are written into the owner's shared RoleButtonArrey by ref,
-                        // not into this Completion. The list is rebuilt from that array right
-                        // after, so the event sees a List<string> on both paths.
-                        completion.mResult = new BLL.bllCommodityTurnOver(this.owner.CurrentUserObj).GetCommodityTurnOverView(this.vRecordnumber, this.AllRecords, ref completion.vCount, this.SearchRecord, this.lcOownCode, this.tcOptionType, ref this.owner.RoleButtonArrey);
-                        // This copy must follow the call. Before it, RoleButton still holds
-                        // whatever the previous view job left there.
-                        this.owner.RoleButton = new System.Collections.Generic.List<string>(this.owner.RoleButtonArrey);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // The remote path writes the role list straight into owner.RoleButton as
@@ -431,11 +408,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        // p_Error is passed by ref into this worker's own field. The completed
-                        // event carries only the file result.
-                        completion.mResult = new BLL.bllCommodityTurnOver(this.owner.CurrentUserObj).GetCommodityTurnOverBrowse(this.tcMainstring, this.tcSubstring, this.tcOptionType, ref this.p_Error);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // The remote proxy takes p_Error by ref as well, so the same field
@@ -480,9 +453,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllCommodityTurnOver(this.owner.CurrentUserObj).GetCommodityTurnOverExtraDetail();
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCommodityTurnOverExtraDetail();
@@ -530,9 +501,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllCommodityTurnOver(this.owner.CurrentUserObj).GetCommodityTurnOverUpdate(this.vCommodityTurnOverParam, this.UserAction);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCommodityTurnOverUpdate(this.vCommodityTurnOverParam, this.UserAction);
@@ -584,14 +553,7 @@ namespace FenraTo.MasterProxy {
                 completion.mResult = null;
                 completion.vCount = 0;
                 try {
-                    if (this.owner.TwoTier) {
-                        // Same role-button pattern as the turnover view. The shared array is
-                        // filled by ref and then copied into the owner's list.
-                        completion.mResult = new BLL.bllCommoditySpecific(this.owner.CurrentUserObj).GetCommoditySpecificView(this.vRecordnumber, this.AllRecords, ref completion.vCount, this.SearchRecord, this.lcOownCode, ref this.owner.RoleButtonArrey);
-                        // This copy is needed so both paths hand a List<string> to the event.
-                        // Removing it leaves the remote-path type only on the remote branch.
-                        this.owner.RoleButton = new System.Collections.Generic.List<string>(this.owner.RoleButtonArrey);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // The count and the role list are out parameters ahead of the inputs on
@@ -647,11 +609,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        // p_Error lands in this worker's field by ref and does not reach the
-                        // completed event.
-                        completion.mResult = new BLL.bllCommoditySpecific(this.owner.CurrentUserObj).GetCommoditySpecificBrowse(this.tcMainstring, this.tcSubstring, this.tcOptionType, ref this.p_Error);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCommoditySpecificBrowse(this.tcMainstring, this.tcSubstring, this.tcOptionType, ref this.p_Error);
@@ -694,9 +652,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllCommoditySpecific(this.owner.CurrentUserObj).GetCommoditySpecificExtraDetail();
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCommoditySpecificExtraDetail();
@@ -743,9 +699,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllCommoditySpecific(this.owner.CurrentUserObj).GetCommoditySpecificUpdate(this.vCommoditySpecificParam, this.UserAction);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCommoditySpecificUpdate(this.vCommoditySpecificParam, this.UserAction);
@@ -794,12 +748,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        // Letter details come from the liquidation layer. The start date is a
-                        // DateTime passed by value, so this job never reads later changes to the
-                        // caller's date.
-                        completion.mResult = new BLL.balLiquidation(this.owner.CurrentUserObj).GetLiqLetterExtraDetails(this.tdStartDate, this.tcLetterName, this.tcUserState);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetLiqLetterExtraDetails(this.tdStartDate, this.tcLetterName, this.tcUserState);
@@ -842,9 +791,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllCodeChange(this.owner.CurrentUserObj).GetCodeChangeConstraints();
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCodeChangeConstraints();
@@ -891,9 +838,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllCodeChange(this.owner.CurrentUserObj).GetCodeChangeUpdate(this.vCodeChangeParam, this.OptionName);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCodeChangeUpdate(this.vCodeChangeParam, this.OptionName);
@@ -953,11 +898,7 @@ namespace FenraTo.MasterProxy {
                 completion.mResult = null;
                 completion.vCount = 0;
                 try {
-                    if (this.owner.TwoTier) {
-                        // Count comes back by ref locally and as the first out parameter remotely.
-                        // Both fill completion.vCount, which stays 0 if the call fails.
-                        completion.mResult = new BLL.bllScripChargesException(this.owner.CurrentUserObj).GetScripChgsException(this.vRecordnumber, this.AllRecords, ref completion.vCount, this.SearchRecord, this.lcExchCode, this.lcScripCode, this.ldStart_date, this.tcOptionType, this.tcOption);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // No role buttons are returned for this view, unlike the commodity views.
@@ -1010,9 +951,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllScripChargesException(this.owner.CurrentUserObj).SearchScripChgsException(this.lcSearchstring, this.lcSubString, this.tcOption);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.SearchScripChgsException(this.lcSearchstring, this.lcSubString, this.tcOption);
@@ -1061,9 +1000,7 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) {
-                        completion.mResult = new BLL.bllScripChargesException(this.owner.CurrentUserObj).GetScripChgsExceptionUpdate(this.vScripChgsExceptionParam, this.UserAction, this.tcOption);
-                    }
+                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetScripChgsExceptionUpdate(this.vScripChgsExceptionParam, this.UserAction, this.tcOption);
@@ -1119,11 +1056,7 @@ namespace FenraTo.MasterProxy {
                 // Count preset to 0 so failure reports no records.
                 completion.vCount = 0;
                 try {
-                    if (this.aqan.TwoTier) {
-                        // The local call returns the count by ref. The remote call returns it as
-                        // the first out parameter.
-                        completion.mResult = new BLL.bllPostingAccountDetails(this.aqan.CurrentUserObj).GetPostingAccount(this.vRecordnumber, this.AllRecords, ref completion.vCount, this.SearchRecord, this.lcChargeCode, this.lcOptionType);
-                    }
+                    if (this.aqan.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetPostingAccount(out completion.vCount, this.vRecordnumber, this.AllRecords, this.SearchRecord, this.lcChargeCode, this.lcOptionType);

@@ -83,9 +83,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllPostingAccountDetails(CurrentUserObj).GetPostingAccountDetail(tcCallModule, out vCBDetail);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -126,9 +124,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllPostingAccountDetails(CurrentUserObj).GetPostAccountDtlUpdate(vPostingAccountDetailSC, UserAction);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -168,9 +164,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						new BLL.bllSpecialTermsConditionBrokerage(CurrentUserObj).SpecialBrokDele(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -211,10 +205,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSpecialTermsConditionBrokerage(CurrentUserObj).getSpecialBrokOtherDtls(out this.RoleButtonArrey);
-						this.RoleButton = new List<string>(this.RoleButtonArrey);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -256,9 +247,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSpecialTermsConditionBrokerage(CurrentUserObj).GetSpecialTermsBrokDetails(lcClientCode, tcMainString, tcSubString, out p_Error);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -300,9 +289,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSpecialTermsConditionBrokerage(CurrentUserObj).GetSpecialTermCondBrokerageUpdate(vSpecialTermsConditionBrokParam, UserAction);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -344,9 +331,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllDealerMaster(CurrentUserObj).GetDealerMasterView(vRecordnumber, AllRecords, out vCount, SearchRecord, lcOownCode, lcOptionType, out SearchRecNo);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -390,10 +375,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllDealerMaster(CurrentUserObj).GetDealerMasterDetails(out this.RoleButtonArrey);
-						this.RoleButton = new List<string>(this.RoleButtonArrey);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -435,9 +417,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllDealerMaster(CurrentUserObj).SearchDealerMaster(lcSearchstring, lcSubString);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -477,9 +457,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllDealerMaster(CurrentUserObj).GetDealerMasterUpdate(vDealerMasterParam, UserAction);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -518,9 +496,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllBranchMaster(CurrentUserObj).GetBranchMasterView(vRecordnumber, AllRecords, tcOptionType, out vCount, SearchRecord, lcOownCode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -564,10 +540,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllBranchMaster(CurrentUserObj).GetBranchMasterDetails(OptionType, out this.RoleButtonArrey);
-						this.RoleButton = new List<string>(this.RoleButtonArrey);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -609,9 +582,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllBranchMaster(CurrentUserObj).GetBranchMasterUpdate(vBranchMasterParam, UserAction);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -650,9 +621,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).GetSetupBankUniqueNo();
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -694,9 +663,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).GetSetupAccountsMaster(vRecordnumber, AllRecords, out vCount, SearchRecord, lcOownCode, tcOptionType, out CsvFileName, out SearchRecNo);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -741,9 +708,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).GetDosSetupAccountsMaster(lcMainString, tcfilename, tncopies, tnFileType, tcFirmname, out p_OutputType);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -786,10 +751,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).GetSetupAccountsDetails(out this.RoleButtonArrey);
-						this.RoleButton = new List<string>(this.RoleButtonArrey);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -833,9 +795,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).SearchSetupAccountMaster(lcSearchstring, lcSubString);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -874,9 +834,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).GetSetupAccountMasterUpdate(vSetupAccountsParam, UserAction);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -919,9 +877,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).GetSetupDividendReferenceMaster(vRecordnumber, AllRecords, out vCount, SearchRecord, lcOownCode, tcOptionType, out SearchRecNo);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -961,10 +917,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).GetSetupDividendReferenceDetails(out this.RoleButtonArrey);
-						this.RoleButton = new List<string>(this.RoleButtonArrey);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1003,9 +956,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).SearchSetupDividendReference(lcSearchstring, lcSubString);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1043,9 +994,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).GetSetupDividendReferenceUpdate(vSetupDividendReferenceParam, UserAction);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1081,9 +1030,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateDividendAgreement(lcMainCode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1118,9 +1065,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateDividendReferenceRemoval(lcMainCode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1156,9 +1101,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateExchangeRemoval(lcScripcode, lcMaincode, lcSettlementNo, lcExchangeCode, tcSeriesCode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1194,9 +1137,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateExchangeCsvDuplicate(lcScripcode, lcExchangeCode, tcSeriesCode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1231,9 +1172,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateBrokerageSettNoAsync(tnSettnoSearch);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1267,9 +1206,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						new BLL.bllWebPortalBrokerage(CurrentUserObj).WebBrokerageServiceDele(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1304,10 +1241,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).getWebPortalBrokOtherDtls(out this.RoleButtonArrey);
-						this.RoleButton = new List<string>(this.RoleButtonArrey);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1344,9 +1278,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).GetWebPortalBrokerageParaUpdate(vWebPortalBrokerageParam, UserAction);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1382,9 +1314,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).GetWebPortalBrokrageParaView(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1421,9 +1351,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).GetWebPortalBrokrageParaEdit(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1458,9 +1386,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						new BLL.bllWebPortalAuthentication(CurrentUserObj).WebAuthenticationDele(tcClientcode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1494,9 +1420,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).GetWebAuthenticationMasterUpdate(vWebPortalAuthenticationParam, UserAction);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1531,9 +1455,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).GetWebAuthenticationMasterView(lcClientCode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1568,9 +1490,7 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).GetWebAuthenticationMasterEdit(lcClientCode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1606,9 +1526,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).ValidateWebAuthenDuplicate(lcClientCode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1644,9 +1562,7 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).ValidateWebAuthenRemoval(lcClientCode);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;

@@ -43,10 +43,7 @@ namespace FenraTo.MasterProxy {
                     // TwoTier selects local business logic built with the current user, and
                     // otherwise a fresh remote client from the factory is used for the call.
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllClientScripBrokerage(owner.CurrentUserObj)
-                            .SearchClientScripBrokerage(lcSearchstring, lcSubString);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A new remote client is created for each call rather than shared between
@@ -109,10 +106,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllClientScripBrokerage(owner.CurrentUserObj).GetClientScripBrokerageUpdate(
-                         vClientScripBrokerageParam, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -167,13 +161,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        // The local logic returns the output type through a ref argument, while
-                        // the remote call below returns it as an out parameter in first position.
-                        completion.mResult = new BLL.bllClientScripBrokerage(owner.CurrentUserObj).GetDosClientScripBrokerage(
-                            tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode,
-                            ref completion.p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -222,10 +210,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllClientScripBrokerage(owner.CurrentUserObj).getClientScripCompany(lcSearchstring,
-                            lcSubString);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -272,10 +257,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllClientScripBrokerage(owner.CurrentUserObj).GetClientScripnName(tcSearchType,
-                            tcSearchCode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -327,14 +309,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllConsolidatedScripBrokerage(owner.CurrentUserObj).GetConsolidatedScripView(
-                            vRecordnumber, AllRecords, ref completion.vCount, SearchRecord, lcOownCode, tcOptionType,ref owner.RoleButtonArrey);
-                        // The local logic fills RoleButtonArrey by reference, and a list copy is
-                        // then stored in RoleButton, so the completion event reads the same owner
-                        // field on both paths.
-                        owner.RoleButton = new List<string>(owner.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -391,13 +366,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        // p_Error is passed by reference on the job itself, so any value written
-                        // back stays on this job and does not go into the completion.
-                        completion.mResult = new BLL.bllConsolidatedScripBrokerage(owner.CurrentUserObj).GetConsolidatedScripBrkBrowse(
-                            tcMainstring,
-                            tcSubstring, tcOptionType, ref p_Error);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -444,11 +413,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllConsolidatedScripBrokerage(owner.CurrentUserObj).GetConsolidatedScripBrokerageUpdate(
-                         vConsolidatedScripBrkParam,
-                           UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -500,15 +465,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllBrokerageSharing(owner.CurrentUserObj).GetBrokerageSharingView(vRecordnumber,
-                            AllRecords,
-                            ref completion.vCount, SearchRecord, lcOownCode, tcOptionType,ref owner.RoleButtonArrey);
-                        // As with the consolidated view, a list copy of the role buttons from the
-                        // local logic is stored on the owner so the completion event reads
-                        // RoleButton on either path.
-                        owner.RoleButton = new List<string>(owner.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -560,13 +517,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        // p_Error is passed by reference and stays on the job, and the completion
-                        // event carries only the result.
-                        completion.mResult = new BLL.bllBrokerageSharing(owner.CurrentUserObj).GetBrokerageSharingBrowse(tcMainstring,
-                            tcSubstring,
-                            tcOptionType, ref p_Error);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -614,11 +565,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllBrokerageSharing(owner.CurrentUserObj).GetBrokerageSharingUpdate(
-                            vBrokerageSharingMasterParam,
-                            UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -673,11 +620,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllBrokerageSharing(owner.CurrentUserObj).GetDosBrokerageSharing(tcMainstring,
-                            tcfilename,
-                            tncopies, tnFileType, tcStartCode, tcEndCode, ref completion.p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -729,10 +672,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllBrokerageSharing(owner.CurrentUserObj).getNRIFileExpClient(llUCCCategory,
-                            tcFilterString);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -785,14 +725,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).GetFamilyDetails(vRecordnumber, AllRecords,
-                            vFamilyCode,
-                            IsLoadCountry, tcOptionType, ref completion.vCount, ref owner.RoleButtonArrey);
-                        // Keeps RoleButton in step with the array filled by the local family
-                        // logic, since the completion event reads only RoleButton.
-                        owner.RoleButton = new List<string>(owner.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -842,9 +775,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).GetBlankFamilySegmentActivation();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -890,12 +821,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        // The local call passes 1 as a second argument that the remote call does
-                        // not take, so the two paths do not share a signature here.
-                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).GetFamilySegmentActivation(vFamilyCode,
-                            1);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -940,9 +866,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).GetFamilyOtherDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -994,10 +918,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).getfamily(tcMainString, tnAngleSelection,
-                            tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -1049,12 +970,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    {
-                        // The message comes back by reference from the local logic and as the
-                        // first out parameter from the remote call.
-                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).SetFamilyDetails(vFamilyParam, UserAction,
-                            ref completion.gMessage);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();

@@ -21,9 +21,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             try {
                 // With TwoTier set, the local business layer is called in-process. Otherwise the
                 // call goes to a service client, which is created fresh for every call.
-                if (TwoTier) {
-                    mResult = new BLL.bllFamilyMaster(CurrentUserObj).getfamilyMasterSearch(tcMainstring);
-                } else {
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                     var client = ServiceFactory.CreateMasterClient();
                     mResult = client.getfamilyMasterSearch(tcMainstring);
                 }
@@ -52,14 +50,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) {
-                    // The local layer returns role buttons as an array through the shared
-                    // RoleButtonArrey field, and they are copied into RoleButton. If the array
-                    // comes back null, the List constructor throws ArgumentNullException, which is
-                    // caught and reported like any other failure.
-                    mResult = new BLL.bllCourierMaster(CurrentUserObj).GetCourierMaster(vRecordnumber, AllRecords, vCourierCode, tcOptionType,  out vCount, out RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                } else {
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                     var client = ServiceFactory.CreateMasterClient();
                     // The service proxy puts out parameters first, so the argument order differs
                     // from the BLL call above. Here RoleButton is assigned directly, with no copy.
@@ -90,9 +81,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       string mResult = string.Empty;
                                                                       string gMessage = string.Empty;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              mResult = new BLL.bllCourierMaster(CurrentUserObj).SetCourierMaster(vCourierParam, UserAction, out gMessage);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               // On the service path gMessage comes first, because
@@ -123,10 +112,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) {
-                    mResult = new BLL.bllSubGroupMaster(CurrentUserObj).GetSubfamily(tnAngleselection,
-                        tcMainString, cOutputFileName, NoOfCopies, tcCompnayName, cAction);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     var client = ServiceFactory.CreateMasterClient();
                     mResult = client.GetSubfamily(tnAngleselection, tcMainString,
@@ -154,12 +140,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) {
-                    // The role buttons go through the shared RoleButtonArrey field before being
-                    // copied into RoleButton, the same as the courier load.
-                    mResult = new BLL.bllSubGroupMaster(CurrentUserObj).GetSubGroupMaster(vRecordnumber, AllRecords, vSubGroupCode, IsLoadCountry, tcOptionType, out vCount, out RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     var client = ServiceFactory.CreateMasterClient();
                     // Out parameters come first on the proxy. RoleButton is replaced by whatever
@@ -189,9 +170,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       string mResult = string.Empty;
                                                                       string gMessage = string.Empty;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              mResult = new BLL.bllSubGroupMaster(CurrentUserObj).SetSubGroupMaster(vSubGroupParam, UserAction, out gMessage);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.SetSubGroupMaster(out gMessage, vSubGroupParam, UserAction);
@@ -223,9 +202,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) {
-                    mResult = new BLL.bllSubGroupMaster(CurrentUserObj).getSubGroupMasterSearch(tcMainstring);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     var client = ServiceFactory.CreateMasterClient();
                     mResult = client.getSubGroupMasterSearch(tcMainstring);
@@ -250,13 +227,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              // The local path fills the shared RoleButtonArrey
-                                                                              // and then copies it. A null array becomes a
-                                                                              // reported ArgumentNullException.
-                                                                              mResult = new BLL.bllAnalystMaster(CurrentUserObj).GetAnalystMaster(vRecordnumber, AllRecords, vAnalystCode, tcOptionType, out vCount, out RoleButtonArrey);
-                                                                              RoleButton = new List<string>(RoleButtonArrey);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               // The proxy argument order puts vCount and
@@ -288,9 +259,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       string mResult = string.Empty;
                                                                       string gMessage = string.Empty;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              mResult = new BLL.bllAnalystMaster(CurrentUserObj).SetAnalystMaster(vAnalystParam, UserAction, out gMessage);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.SetAnalystMaster(out gMessage, vAnalystParam, UserAction);
@@ -319,12 +288,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              // Role buttons are copied from the shared array
-                                                                              // field, so a null array fails the call.
-                                                                              mResult = new BLL.bllAnalystMaster(CurrentUserObj).GetScripAnalystMaster(vRecordnumber, AllRecords, vAnalystCode, tcOptionType, out vCount, out RoleButtonArrey);
-                                                                              RoleButton = new List<string>(RoleButtonArrey);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               // This overwrites the shared RoleButton field on the
@@ -357,9 +321,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       // string.
                                                                       string mResult = null;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              mResult = new BLL.bllAnalystMaster(CurrentUserObj).SetScripAnalyst(tcOptionType, tcAnalystcode, tcScripcode, tcCalltype, tcBuysell, tnStoploss, tnTargetprice, tdStarttime, tdEndttime);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.SetScripAnalyst(tcOptionType, tcAnalystcode, tcScripcode, tcCalltype, tcBuysell, tnStoploss, tnTargetprice, tdStarttime, tdEndttime);
@@ -391,11 +353,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) {
-                    // On the local path the out format number comes last. On the proxy path it
-                    // comes first.
-                    mResult = new BLL.bllQueryFIIConfDetails(CurrentUserObj).GetQueryFIICheckGet_Details(tcClientCode, tcSegment, tnFormatNumber, tcUserState, out tnNextFormatNo);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     var client = ServiceFactory.CreateMasterClient();
                     mResult = client.GetQueryFIICheckGet_Details(out tnNextFormatNo, tcClientCode, tcSegment, tnFormatNumber, tcUserState);
@@ -424,13 +382,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              // In this BLL signature the out count is the third
-                                                                              // argument, not the last, and role buttons still
-                                                                              // come back through RoleButtonArrey.
-                                                                              mResult = new BLL.bllQueryFIIConfDetails(CurrentUserObj).GetQueryFIIConfMasterView(vRecordnumber, AllRecords, out vCount, SearchRecord, lcOownCode, lcSegment, lnFormatNumber, tcOptionType, out RoleButtonArrey);
-                                                                              RoleButton = new List<string>(RoleButtonArrey);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               // The proxy puts both out parameters first.
@@ -462,9 +414,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (TwoTier) {
-                    mResult = new BLL.bllQueryFIIConfDetails(CurrentUserObj).GetQueryFIIConfMasterUpdate(vQueryFIIConfParam, filePath, fileName, UserAction);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     var client = ServiceFactory.CreateMasterClient();
                     mResult = client.GetQueryFIIConfMasterUpdate(vQueryFIIConfParam, filePath, fileName, UserAction);
@@ -492,9 +442,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              mResult = new BLL.bllQueryFIIConfDetails(CurrentUserObj).SearchQueryFIIConfMaster(lcSearchstring, lcSubString);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.SearchQueryFIIConfMaster(lcSearchstring, lcSubString);
@@ -522,9 +470,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       string mResult = null;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              mResult = new BLL.bllZonalMaster(CurrentUserObj).GetZoneDetails(vZonalParam, UserAction);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.GetZoneDetails(vZonalParam, UserAction);
@@ -552,11 +498,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              // The local layer returns no role-button array here,
-                                                                              // so RoleButton is left untouched.
-                                                                              mResult = new BLL.bllZonalMaster(CurrentUserObj).GetZonal(vRecordnumber, AllRecords, tcOptionType, out vCount);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.GetZonal(out vCount, vRecordnumber, AllRecords, tcOptionType);
@@ -586,11 +528,7 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) {
-                                                                              // Neither path touches RoleButton, so it keeps
-                                                                              // whatever a previous load left in it.
-                                                                              mResult = new BLL.bllIntroducerMaster(CurrentUserObj).GetIntroducerMaster(vRecordnumber, AllRecords, vCourierCode, tcOptionType, out vCount);
-                                                                          }
+                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.GetIntroducerMaster(out vCount, vRecordnumber, AllRecords, vCourierCode, tcOptionType);

@@ -25,12 +25,7 @@ namespace FenraTo.MasterProxy {
                     // TwoTier chooses the path. When true, the business layer runs in this process
                     // as the current user. When false, the request goes through a service channel.
                     if (client.TwoTier)
-                    {
-                        // The local layer returns the message through a ref argument. The remote
-                        // contract puts it as the first out parameter, so the two calls list their
-                        // arguments in a different order.
-                        mResult = new BLL.bllIntroducerMaster(client.CurrentUserObj).SetIntroducerMaster(vIntroducerParam, UserAction, ref gMessage);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A new channel is created for each call and is never shared between work
@@ -63,9 +58,7 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    {
-                        mResult = new BLL.bllTeamLeaderMaster(client.CurrentUserObj).GetTeamLeaderMaster(vRecordnumber, AllRecords, vCourierCode, tcOptionType, ref vCount);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -91,9 +84,7 @@ namespace FenraTo.MasterProxy {
                 string gMessage = string.Empty;
                 try {
                     if (client.TwoTier)
-                    {
-                        mResult = new BLL.bllTeamLeaderMaster(client.CurrentUserObj).SetTeamLeaderMaster(vTeamLeaderMasterParam, UserAction, ref gMessage);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -118,15 +109,7 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    {
-                        // The local layer fills the shared RoleButtonArrey field by reference, and
-                        // the next line copies it into RoleButton. Completion handlers only ever
-                        // read RoleButton, so both tiers must end with that field set.
-                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetReferenceMaster(vRecordnumber, AllRecords, vCourierCode, ref vCount, ref client.RoleButtonArrey);
-                        // If the layer throws before this line, RoleButton keeps whatever an
-                        // earlier call left in it, and the completion still passes that value on.
-                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -156,9 +139,7 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { 
-                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GenerateStateList(); 
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -182,9 +163,7 @@ namespace FenraTo.MasterProxy {
                 string gMessage = string.Empty;
                 try {
                     if (client.TwoTier)
-                    {
-                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).SetReferenceMaster(vReferenceMasterParam, UserAction, ref gMessage);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -209,9 +188,7 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { 
-                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetOccupation(); 
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -231,9 +208,7 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { 
-                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetDesignation(); 
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -253,9 +228,7 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { 
-                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetAddProof(); 
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -275,9 +248,7 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { 
-                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetFatcaMasters(); 
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -302,9 +273,7 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    {
-                        mResult = new BLL.bllRelationshipMaster(client.CurrentUserObj).GetRelationshipMaster(vRecordnumber, AllRecords, vCourierCode, tcOptionType, ref vCount);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -328,9 +297,7 @@ namespace FenraTo.MasterProxy {
                 string gMessage = string.Empty;
                 try {
                     if (client.TwoTier)
-                    {
-                        mResult = new BLL.bllRelationshipMaster(client.CurrentUserObj).SetRelationshipMaster(vRelationshipMasterParam, UserAction, ref gMessage);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -356,9 +323,7 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    {
-                        mResult = new BLL.bllProductMaster(client.CurrentUserObj).GetFullProductMaster(vRecordnumber, AllRecords, vProductCode, tcOptionType, ref vCount);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -382,9 +347,7 @@ namespace FenraTo.MasterProxy {
                 string gMessage = string.Empty;
                 try {
                     if (client.TwoTier)
-                    {
-                        mResult = new BLL.bllProductMaster(client.CurrentUserObj).SetProductMaster(vProductParam, UserAction, ref gMessage);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -408,9 +371,7 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { 
-                        mResult = new BLL.bllOrderPassonVariation(client.CurrentUserObj).Remissierorderpasson(); 
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -434,9 +395,7 @@ namespace FenraTo.MasterProxy {
                 string mResult = null;
                 try {
                     if (client.TwoTier)
-                    { 
-                        mResult = new BLL.bllOrderPassonVariation(client.CurrentUserObj).RemissierOrderUpload(lcFileName, tcmainfilename); 
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -460,9 +419,7 @@ namespace FenraTo.MasterProxy {
                 string mResult = null;
                 try {
                     if (client.TwoTier)
-                    { 
-                        mResult = new BLL.bllOrderPassonVariation(client.CurrentUserObj).BulkRemiOrdUpload(lcFileName, tcmainfilename); 
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -487,9 +444,7 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    {
-                        mResult = new BLL.bllOdinVarMargin(client.CurrentUserObj).OdinMarginDataView(RecordNum, AllRecords, tcOptionType, ref vCount);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -513,9 +468,7 @@ namespace FenraTo.MasterProxy {
                 string mResult = null;
                 try {
                     if (client.TwoTier)
-                    { 
-                        mResult = new BLL.bllOdinVarMargin(client.CurrentUserObj).odinMarginSave(Modvarmarginparam, cCalledFor); 
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -540,13 +493,7 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    {
-                        // This follows the same rule as GetReferenceMasterAsync. The local layer
-                        // fills RoleButtonArrey by reference, and RoleButton is rebuilt from it so
-                        // the completion sees a list.
-                        mResult = new BLL.bllCmsBank(client.CurrentUserObj).GetCMSBank(vRecordnumber, AllRecords, tcOptionName, ref vCount, ref client.RoleButtonArrey);
-                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();

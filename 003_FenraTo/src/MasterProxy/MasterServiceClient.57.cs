@@ -12,9 +12,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllCliaddmodification(CurrentUserObj).getSearchMaster(tnAngleselection, lcFilter, tnOptionNo, tcsubstring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -43,10 +41,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllCliaddmodification(CurrentUserObj).GetClientAddress(vRecordnumber, AllRecords, cclientcode, out vCount, out RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -74,9 +69,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllCliaddmodification(CurrentUserObj).getstatecitylookup();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -104,9 +97,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllCliaddmodification(CurrentUserObj).GetAddressDetails(vAddressParam, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -135,10 +126,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllCliUccDetails(CurrentUserObj).GetUccDetails(vRecordnumber, AllRecords, cclientcode, out vCount, out RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -166,9 +154,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllCliUccDetails(CurrentUserObj).GetUccUpdate(vUccParam, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -196,9 +182,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllCliUccDetails(CurrentUserObj).GetNomineeUpdate(vNomineeParam, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -226,10 +210,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientGlobalOption(CurrentUserObj).getClientGlobalDetails(OptionName, out RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -257,9 +238,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientGlobalOption(CurrentUserObj).getclientglobalupdate(vGlobalParam, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -288,10 +267,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientMasterBrokerage(CurrentUserObj).GetClientBrokDetails(vRecordnumber, AllRecords, cclientcode, TableName, out vCount, out RoleButtonArrey, brcode, familycode);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -319,9 +295,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientMasterBrokerage(CurrentUserObj).GetBrokeCodeMaster(Tablename);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -349,9 +323,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientMasterBrokerage(CurrentUserObj).GetChargeCodeMaster(Tablename);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -379,9 +351,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientMasterBrokerage(CurrentUserObj).GetBrokUpdate(vUccParam, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -410,10 +380,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllContractSTPSetting(CurrentUserObj).GetContractSTPDetails(vRecordnumber, AllRecords, cclientcode, out vCount, out RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -441,9 +408,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllContractSTPSetting(CurrentUserObj).GetContractStpDetails(vAddressParam);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -472,10 +437,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).GetExchangeMaster(RecordNum, AllRecords, tcOptionType, out vCount, out RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -503,9 +465,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).GetExchangeDetails(vExchParam, UserAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -534,10 +494,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).GetEmployeeMaster(RecordNum, AllRecords, tcOptionType, out vCount, out RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -565,9 +522,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).SetEmpTargetMaster(vExchParam);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -596,10 +551,7 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllExchangeBooktype(CurrentUserObj).GetExchangeBooktype(RecordNum, AllRecords, tcOptionType, out vCount, out RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();

@@ -33,10 +33,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if(TwoTier)
-                {
-                    BLL.bllExchangeBooktype BllINfo = new BLL.bllExchangeBooktype(CurrentUserObj);
-                    mResult = BllINfo.GetExchangeBooktypeDetails(vExchParam, UserAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -71,10 +68,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllExchangeBooktype BllINfo = new BLL.bllExchangeBooktype(CurrentUserObj);
-                    mResult = BllINfo.GetExchComboDetails();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -105,16 +99,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllAccountGroup BllINfo = new BLL.bllAccountGroup(CurrentUserObj);
-                    // The business layer fills RoleButtonArrey by ref. The list below is then
-                    // built from that array, so the handler gets a List<string> on both paths.
-                    mResult = BllINfo.GetAccountGroupDetail(RecordNum, AllRecords, OptionType, ref vCount, ref RoleButtonArrey, ref AccountGroup);
-                    // If the business layer leaves RoleButtonArrey null, the List constructor
-                    // throws ArgumentNullException. The catch below turns it into the event's
-                    // error, and mResult and vCount keep whatever was already assigned.
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -147,10 +132,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllAccountGroup BllINfo = new BLL.bllAccountGroup(CurrentUserObj);
-                    mResult = BllINfo.GetAccountGroupMaster(vExchParam, UserAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -177,11 +159,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllAccountGroup BllINfo = new BLL.bllAccountGroup(CurrentUserObj);
-                    mResult = BllINfo.GetActGroupUpdate(vActGrpParam, UserAction);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -208,10 +186,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllAccountGroup BllINfo = new BLL.bllAccountGroup(CurrentUserObj);
-                    mResult = BllINfo.GetGroupComboDetails();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -238,10 +213,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllAccountGroup BllINfo = new BLL.bllAccountGroup(CurrentUserObj);
-                    mResult = BllINfo.CheckGroupCodeDetails(ActGroupCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -269,14 +241,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllGlobalCharges BllINfo = new BLL.bllGlobalCharges(CurrentUserObj);
-                    // As with account groups, the role list comes back in the shared
-                    // RoleButtonArrey and is copied into a new RoleButton list. A null array ends
-                    // up as the event's error.
-                    mResult = BllINfo.GetGlobalChargesDetails(RecordNum, AllRecords, lcClientCode, tcOptionType, ref vCount, ref RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -305,11 +270,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllGlobalCharges BllINfo = new BLL.bllGlobalCharges(CurrentUserObj);
-                    mResult = BllINfo.GetGlobalChargesUpdate(vGlobalParm, UserAction);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -336,11 +297,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllGlobalCharges BllINfo = new BLL.bllGlobalCharges(CurrentUserObj);
-                    mResult = BllINfo.getChargesUpdateGrid(lcClientCode);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -367,10 +324,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllGlobalCharges BllINfo = new BLL.bllGlobalCharges(CurrentUserObj);
-                    mResult = BllINfo.getChargesMasterGrid();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -400,14 +354,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
-                    // tcClientCode is passed by ref and may be rewritten by the lookup. The new
-                    // value is not forwarded to the handler, which gets only mResult, vCount and
-                    // CurrPos.
-                    mResult = BllINfo.getClientMasterInfo(CurrentRecord, ref tcClientCode, ref vCount, ref CurrPos, tcCallingfrom);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -438,13 +385,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
-                    // The count is the return value, and the role list comes back through the
-                    // shared array, copied into RoleButton the same way as the detail calls.
-                    mResult = BllINfo.getClientMaxCount(ref RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -479,12 +420,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
-                    // The business call takes the codes by ref in the order Termcode, Clientcode,
-                    // Branchcode, CIvrcode, after the client code.
-                    mResult = BllINfo.getIndClientDet(tcClientcode,ref Termcode,ref Clientcode,ref Branchcode,ref CIvrcode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -513,12 +449,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
-                    // The local call is named getClientSearchMaster, while the service call is
-                    // getSearchClient; both feed the same event.
-                    mResult = BllINfo.getClientSearchMaster(lcfilter, SingleClData);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -545,10 +476,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
-                    mResult = BllINfo.getSearchClientDtls(lcfilter, SingleClData);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -575,10 +503,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
-                    mResult = BllINfo.getClientSearchbyClientCode(lcfilter, lcOption);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -605,10 +530,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
-                    mResult = BllINfo.getISINCodebyScripCode(lcfilter);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -635,10 +557,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
-                    mResult = BllINfo.getDirectClCodedet(maincode, directcode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -665,12 +584,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    // Client master lookups go through bllMasterCreation, not bllClientInformation
-                    // like the other client calls.
-                    BLL.bllMasterCreation masCreationInfo = new BLL.bllMasterCreation(CurrentUserObj);
-                    mResult = masCreationInfo.getClientMaster(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -699,11 +613,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllMasterCreation masCreationInfo = new BLL.bllMasterCreation(CurrentUserObj);
-                    // The business call takes vCount by ref last; the service takes it out first.
-                    mResult = masCreationInfo.getClientCount(CurrentRecord, AllRecords,ref vCount);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();

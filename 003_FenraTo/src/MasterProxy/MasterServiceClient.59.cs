@@ -52,7 +52,7 @@ namespace FenraTo.MasterProxy {
                 // TwoTier chooses between calling the business layer in this process with the
                 // current user object and calling the remote master service.
                 if(this.TwoTier)
-                     mResult = new BLL.bllfirstholder(CurrentUserObj ).getfirstholder(tcClientCode);
+                     { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     // A new service client is created for every call; no client is kept on this
@@ -114,10 +114,7 @@ namespace FenraTo.MasterProxy {
                 // Two-tier calls bllSecondHolder directly; otherwise the remote getSecondHolder
                 // operation is used.
                 if (this.TwoTier)
-                {
-
-                    mResult = new BLL.bllSecondHolder(CurrentUserObj).getsecondholder(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -166,10 +163,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-
-                    mResult = new BLL.bllThirdHolder(CurrentUserObj).getThirdholder(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -217,10 +211,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-
-                    mResult = new BLL.bllAdditionalInform(CurrentUserObj).getAdditionalInformation(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -267,11 +258,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-
-                    // Two-tier goes through bllKRADetails, with no client filter.
-                    mResult = new BLL.bllKRADetails(CurrentUserObj).getKRALookup();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -315,13 +302,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-
-                    // In two-tier mode this uses bllAdditionalInform.getKRAAdditionalGrid, while
-                    // the remote path calls getAddnlGridLookup. The two names differ, but they
-                    // serve the same event.
-                    mResult = new BLL.bllAdditionalInform(CurrentUserObj).getKRAAdditionalGrid();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -374,11 +355,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    // The business call gets both the code and the name, in the same order the
-                    // service operation takes them.
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getBackOfficeI(tcClientCode, tcClientName);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -426,11 +403,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    // All bllBackOffice-based lookups build a new business object per call with
-                    // the current user object.
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getBackOfficeII(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -478,9 +451,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getBackOfficeIII(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -528,9 +499,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getBrokerage(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -578,9 +547,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getUserDefineDetailII(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -627,9 +594,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getUserDefine(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -676,9 +641,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getSmsInfo(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -725,9 +688,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getClientStatus(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -775,9 +736,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getBasicDataIV(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -825,9 +784,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getJointHolder(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -870,11 +827,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    // The business method is named getUccDetails, while the service operation is
-                    // getUccMastDetails.
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getUccDetails(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -914,11 +867,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    // The proxy names use GenOpt and the business methods use GenOption, with
-                    // matching numerals.
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getGenOptionI(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -963,9 +912,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getGenOptionII(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -1010,9 +957,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getGenOptionIII(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -1057,9 +1002,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getGenOptionIV(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -1102,9 +1045,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj).getGenOptionV(tcClientCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -1150,9 +1091,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    mResult = new BLL.bllBackOffice(CurrentUserObj ).getGenOptionVI( tcClientCode );
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();

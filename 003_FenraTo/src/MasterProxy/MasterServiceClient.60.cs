@@ -64,9 +64,7 @@ namespace FenraTo.MasterProxy {
                 // Only an exact true selects the local path. Any other value goes to the remote
                 // service.
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getOtherDetailsMaster();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     // A new client is created on each call, so no channel state is shared between
@@ -104,9 +102,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).GetFirmBehviour();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -142,9 +138,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getLabelidentifier();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -180,9 +174,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getEditRec(RecordNo, out Clientcode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -216,9 +208,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getDematDetails(lcClientcode, listDpDetails);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -252,9 +242,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getDuplicateDetails(ClientCode, TerminalCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -288,9 +276,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getDuplicatePan(PanCardNo);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -324,9 +310,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getDuplicateTerminal(ClientCode, TerminalCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -361,9 +345,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getJointHolderDetail(RecordNo, out Clientcode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -396,9 +378,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getClientCodeTerm(TerminalCode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -433,9 +413,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getFatcaDetails(RecordNo, out Clientcode, TabOption);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -469,9 +447,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getScanImage(Clientcode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -504,9 +480,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getCentralKycDetails(RecordNo,Clientcode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -540,9 +514,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllScanUploadDetails(CurrentUserObj).GetScanUploadMasters(tnAngleSelection,tcMainString);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -578,9 +550,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllScanUploadDetails(CurrentUserObj).getScanUpload(objGetClientListCrietria, UserAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -614,9 +584,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllScanUploadDetails(CurrentUserObj).getScanImageUpload(Clientcode,DocumentID);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -650,9 +618,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllScanUploadDetails(CurrentUserObj).GetScanImageDetails(objGetClientListCrietria);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -687,9 +653,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllSubBrokVariation(CurrentUserObj).getSubBrokMasterDetails();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -723,9 +687,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllSubBrokVariation(CurrentUserObj).getSubBrokFillMaster(Cbranchcode,lcFilter,Criteria);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -759,9 +721,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.bllSubBrokVariation(CurrentUserObj).GetSubBrokVarUpdate(vUccParam, UserAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -795,9 +755,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                {
-                    mResult = new BLL.BLLGlobalSettings(CurrentUserObj).GetGlobalSelectionDetails(selectionCriteria);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();

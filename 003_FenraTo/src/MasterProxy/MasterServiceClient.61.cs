@@ -19,12 +19,7 @@ namespace FenraTo.MasterProxy {
                     // TwoTier chooses the path. When it is true, the business layer runs in this
                     // process under CurrentUserObj. When it is false, a service client is created
                     // for this call and the request goes over WCF.
-                    if (this.TwoTier) {
-                        // The local and remote paths must be given the same argument list in the
-                        // same order. The business layer and the service operation are expected to
-                        // return the same result shape, List<clsZipFile>.
-                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).GetMarginDetails(fileName, tcPeriodicity, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tnignoreswprovider);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         // A new client comes from ServiceFactory on every call. This proxy is not
                         // reused for the remote hop.
@@ -62,9 +57,7 @@ namespace FenraTo.MasterProxy {
                 string _MarginDetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).InsertMarginDetails(fileName, tcOptionName);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _MarginDetails = serviceClient.InsertMarginDetails(fileName, tcOptionName);
@@ -90,9 +83,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _MarginDetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).GetPeriodicity(ctclSoftwareProvider);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _MarginDetails = serviceClient.GetPeriodicity(ctclSoftwareProvider);
@@ -119,9 +110,7 @@ namespace FenraTo.MasterProxy {
                 string _MarginDetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).QuickSave(fileName);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _MarginDetails = serviceClient.QuickSaveMarginDetails(fileName);
@@ -143,18 +132,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _RegionalDetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        // Local path: the business layer fills the shared RoleButtonArrey by
-                        // reference, and the next line copies it into RoleButton. The two lines
-                        // must stay in this order so that RoleButton reflects the array this call
-                        // just produced.
-                        _RegionalDetails = new bllRegionalMaster(this.CurrentUserObj).getRegionalDetails(ref this.RoleButtonArrey);
-                        // A fresh list is built on every call, so a list handed to an earlier
-                        // completion handler is not changed by this assignment. If RoleButtonArrey
-                        // comes back null, the List constructor throws, and the exception is
-                        // reported through the Completed event.
-                        this.RoleButton = new List<string>(this.RoleButtonArrey);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         // Remote path: RoleButton is filled through an out argument on the worker
@@ -182,14 +160,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _ZonalCode = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        // This is the same shared-field pattern as getRegionalDetailsAsync:
-                        // RoleButtonArrey and RoleButton are instance fields. Overlapping zonal
-                        // and regional calls write to the same two fields, so whichever finishes
-                        // last decides what both callbacks read.
-                        _ZonalCode = new bllRegionalMaster(this.CurrentUserObj).getZonalCode(ref this.RoleButtonArrey);
-                        this.RoleButton = new List<string>(this.RoleButtonArrey);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         // The out argument writes straight into the RoleButton field. It is not
@@ -218,9 +189,7 @@ namespace FenraTo.MasterProxy {
                 string _RegionalMaster = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _RegionalMaster = new bllRegionalMaster(this.CurrentUserObj).ExProcRegionalMast(vGetProcRegionalParam, UserAction);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _RegionalMaster = serviceClient.ExProcRegionalMast(vGetProcRegionalParam, UserAction);
@@ -246,9 +215,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _wmsdetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _wmsdetails = new bllWMSDetails(this.CurrentUserObj).get2or3dpdetails(Clientcode, Optiion);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _wmsdetails = serviceClient.get2or3dpdetails(Clientcode, Optiion);
@@ -274,9 +241,7 @@ namespace FenraTo.MasterProxy {
                 string _WMSUpdate = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _WMSUpdate = new bllWMSDetails(this.CurrentUserObj).WMSUpdateData(FileName, Optiion);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _WMSUpdate = serviceClient.WMSUpdateData(FileName, Optiion);
@@ -302,9 +267,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _WMSClientlisttable = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _WMSClientlisttable = new bllWMSDetails(this.CurrentUserObj).getClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _WMSClientlisttable = serviceClient.getWMSClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
@@ -330,9 +293,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _ClientView = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _ClientView = new BLLDalvezoCMView(this.CurrentUserObj).getClientView();
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _ClientView = serviceClient.getClientView();
@@ -358,9 +319,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _ClientView = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _ClientView = new BLLDalvezoCMView(this.CurrentUserObj).getClientDetailView(client);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _ClientView = serviceClient.getClientDetailView(client);
@@ -387,9 +346,7 @@ namespace FenraTo.MasterProxy {
                 List<clsZipFile> _FeFilter = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _FeFilter = new BLLFrontEndPreference(this.CurrentUserObj).getPreferenceData(fileName, oFEFilter, applyForAllClient);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _FeFilter = serviceClient.getPreferenceData(oFEFilter, fileName, applyForAllClient);
@@ -415,9 +372,7 @@ namespace FenraTo.MasterProxy {
                 string _PreferenceDetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _PreferenceDetails = new BLLFrontEndPreference(this.CurrentUserObj).InsertPreferenceDetails(fileName);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _PreferenceDetails = serviceClient.InsertPreferenceDetails(fileName);
@@ -443,9 +398,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _InstrumentData = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _InstrumentData = new BLLFrontEndPreference(this.CurrentUserObj).getInstrumentData();
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _InstrumentData = serviceClient.getInstrumentData();
@@ -471,9 +424,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _FFRenbevex = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _FFRenbevex = new bllRenbevexFrontendpref(this.CurrentUserObj).getrelifrontendprf(tcPeriodicity, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tnTemplateselection);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _FFRenbevex = serviceClient.GetRelifrontendpref(tcPeriodicity, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tnTemplateselection);
@@ -499,9 +450,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _FFRenbevex = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _FFRenbevex = new bllRenbevexFrontendpref(this.CurrentUserObj).getExchRule(tnctclsoftware, lcOption);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _FFRenbevex = serviceClient.getExchRule(tnctclsoftware, lcOption);
@@ -528,9 +477,7 @@ namespace FenraTo.MasterProxy {
                 string _Updatefrontndpref = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _Updatefrontndpref = new bllRenbevexFrontendpref(this.CurrentUserObj).UpdateFrontendpre(tcFilename);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _Updatefrontndpref = serviceClient.Updatefrontndpref(tcFilename);
@@ -557,9 +504,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _Exportedcl = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _Exportedcl = new bllRenbevexFrontendpref(this.CurrentUserObj).GetExportedClforFrontendPref(tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tcComFirmnumber, tcPeriodicityfilter, tcVersionControl, tnTemplateselection);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _Exportedcl = serviceClient.ExportFrontendpref(tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tcComFirmnumber, tcPeriodicityfilter, tcVersionControl, tnTemplateselection);
@@ -586,9 +531,7 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _Scripexbooktype = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        _Scripexbooktype = new bllCompBookTyp(this.CurrentUserObj).getScripexbooktype(tcScripcode);
-                    }
+                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _Scripexbooktype = serviceClient.getScripexbooktype(tcScripcode);

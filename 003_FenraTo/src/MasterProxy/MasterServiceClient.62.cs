@@ -16,10 +16,7 @@ namespace FenraTo.MasterProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (TwoTier) {
-                    BLL.bllCompBookTyp lobjCompBookTyp = new BLL.bllCompBookTyp(CurrentUserObj);
-                    mResult = lobjCompBookTyp.getScripexbooktype(tcCode, tnMarket, tcScripcode);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.getScripexbooktype(tcCode, tnMarket, tcScripcode);
@@ -51,11 +48,7 @@ namespace FenraTo.MasterProxy {
             int vCount = 0;
 
             try {
-                if (TwoTier) {
-                    BLL.bllCompBookTyp lobjCompBookTyp = new BLL.bllCompBookTyp(CurrentUserObj);
-                    mResult = lobjCompBookTyp.getScripCodedetails(vRecordnumber, AllRecords, tcOptionType, out vCount,out RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.getScripCodedetails(out vCount,out RoleButton, vRecordnumber, AllRecords, tcOptionType);
@@ -85,10 +78,7 @@ namespace FenraTo.MasterProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (TwoTier) {
-                    BLL.bllCompBookTyp lobjCompBookTyp = new BLL.bllCompBookTyp(CurrentUserObj);
-                    mResult = lobjCompBookTyp.ScripSearch(tcmainstring);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.ScripSearch(tcmainstring);
@@ -115,10 +105,7 @@ namespace FenraTo.MasterProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (TwoTier) {
-                    BLL.bllCompBookTyp lobjCompBookTyp = new BLL.bllCompBookTyp(CurrentUserObj);
-                    mResult = lobjCompBookTyp.Scripexbooktypeadd(tcScripcode, tcScripxmlfile);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.Scripexbooktypeadd(tcScripcode, tcScripxmlfile);
@@ -147,11 +134,7 @@ namespace FenraTo.MasterProxy {
             Exception _Exception = null;
 
             try {
-                if (TwoTier) {
-                    BLL.bllReciptExsiting lobjReciptExsiting = new BLL.bllReciptExsiting(CurrentUserObj);
-                    mResult = lobjReciptExsiting.getReciptExsitingDetails(out RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.getReciptExsitingDetails(out RoleButton);
@@ -177,10 +160,7 @@ namespace FenraTo.MasterProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (TwoTier) {
-                    BLL.bllReciptExsiting lobjReciptExsiting = new BLL.bllReciptExsiting(CurrentUserObj);
-                    mResult = lobjReciptExsiting.InsertUpdateReceipt(tcCode, tcDesc, tnreprocess, tnhoreprocess, UserAction);
-                }
+                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.InsertUpdateReceipt(tcCode, tcDesc, tnreprocess, tnhoreprocess, UserAction);
@@ -210,10 +190,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllBeneficiaryIDMap lobjbllBeneficiaryIDMap = new BLL.bllBeneficiaryIDMap(CurrentUserObj);
-                    mResult = lobjbllBeneficiaryIDMap.getExchangesBranch();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -246,10 +223,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllBeneficiaryIDMap lobjbllBenf = new BLL.bllBeneficiaryIDMap(CurrentUserObj);
-                    mResult = lobjbllBenf.SetBeneFiciaryIDMap(ExchangeCode, BranchCode, DPID, DPCODE);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -283,11 +257,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllPOAIDMaster lobjPOAidMaster = new BLL.bllPOAIDMaster(CurrentUserObj);
-                    mResult = lobjPOAidMaster.GetPOAIdMaster(RecordNum, AllRecords, tcOptionType, out vCount,out RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -315,10 +285,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllPOAIDMaster lobjPOAidMaster = new BLL.bllPOAIDMaster(CurrentUserObj);
-                    mResult = lobjPOAidMaster.getPOAIdDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -350,10 +317,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllPOAIDMaster lobjPOAidMaster = new BLL.bllPOAIDMaster(CurrentUserObj);
-                    mResult = lobjPOAidMaster.GetPOAIDDetails(vPOAIdParam, UserAction, OptionType);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -385,11 +349,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllNarrationMaster lobjchqbouncemaster = new BLL.bllNarrationMaster(CurrentUserObj);
-                    mResult = lobjchqbouncemaster.getChqbouncemaster(out RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -423,14 +383,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllRequestProcessMaster lobjRequestprocMas = new BLL.bllRequestProcessMaster(CurrentUserObj);
-                    Roleext = lobjRequestprocMas.RoleCheck(out RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                    results = new List<string>(Roleext);
-                   
-                    
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -464,10 +417,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllRequestProcessMaster lobjRequestprocMas = new BLL.bllRequestProcessMaster(CurrentUserObj);
-                    mResult = lobjRequestprocMas.GetData();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -498,10 +448,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllRequestProcessMaster lobjRequestprocMas = new BLL.bllRequestProcessMaster(CurrentUserObj);
-                    mResult = lobjRequestprocMas.InsertRequestprocMas(_lstobj, tcFirmNumber, useraction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -533,10 +480,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
-                    mResult = lobjCodeChange.InsertCodeChange(FileName, optionName);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -567,12 +511,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllCodeChange lbllcodechange = new BLL.bllCodeChange(CurrentUserObj);
-                    Roleext = lbllcodechange.RoleCheck(out RoleButtonArrey, OptionName);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                    results = new List<string>(Roleext);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -605,10 +544,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
-                    mResult = lobjCodeChange.GetDetailsfromtblbrchreq(ldStartDate, ldEndDate, OptionName);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -642,10 +578,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
-                    mResult = lobjCodeChange.GetDetailsfromImport(OptionName, lstClientcode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -677,11 +610,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
-                    mResult = lobjCodeChange.getScripCode(tcSubString);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -713,11 +642,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
-                    mResult = lobjCodeChange.CheckActiveBranch(lcBranchCode);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -751,10 +676,7 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                {
-                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
-                    mResult = lobjCodeChange.SearchAccountTable(lcSearchstring, lcSubString);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();

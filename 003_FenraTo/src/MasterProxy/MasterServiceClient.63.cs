@@ -16,10 +16,7 @@ namespace FenraTo.MasterProxy {
                 // Both paths must return the same type, because the completion arguments wrap
                 // whichever one ran.
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllCodeChange(CurrentUserObj);
-                        retd = objComservice.SearchAccount();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.SearchAccountTable();
@@ -51,10 +48,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objCodeChange = new BLL.bllCodeChange(CurrentUserObj);
-                        retd = objCodeChange.FillBranchLookup();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.FillBranchLookup();
@@ -80,10 +74,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var ObjPositionLimit = new BLL.bllPositionLimit(CurrentUserObj);
-                        retd = ObjPositionLimit.GetExchange();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getExchange();
@@ -109,10 +100,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var ObjPositionLimit = new BLL.bllPositionLimit(CurrentUserObj);
-                        retd = ObjPositionLimit.GetPositionLimitlst(ldExchange, ldExpirydate);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getPosLimit(ldExchange, ldExpirydate);
@@ -138,10 +126,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 string retd = null;
                 try {
-                    if (TwoTier) {
-                        var objPositionLimit = new BLL.bllPositionLimit(CurrentUserObj);
-                        retd = objPositionLimit.UpdatePosLimit(tcFileName, tdTrandate);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.UpdatePosLimit(tcFileName, tdTrandate);
@@ -167,10 +152,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objectbllSegmentClosure = new BLL.bllSegmentClosure(CurrentUserObj);
-                        retd = objectbllSegmentClosure.GetClientListTable(startDate, endDate);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getClientClosingList(startDate, endDate);
@@ -195,10 +177,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objectbllSegmentClosure = new BLL.bllSegmentClosure(CurrentUserObj);
-                        retd = objectbllSegmentClosure.getSegmentClosureDocument();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getSegmentClosureDocument();
@@ -223,10 +202,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objbllMastDetSynchronization = new BLL.bllMastDetSynchronization(CurrentUserObj);
-                        retd = objbllMastDetSynchronization.getFirm();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getFirm();
@@ -253,10 +229,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.modMastDetSynch retd = null;
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllMastDetSynchronization(CurrentUserObj);
-                        retd = objComservice.GetSynchDetails(tcCompFilter, tcncliadddet, tcncliuccdet, tcncliemaildet, tcncliuserdeffield, tcnclicontropt, tcncliremissierdet);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetSynchDetails(tcCompFilter, tcncliadddet, tcncliuccdet, tcncliemaildet, tcncliuserdeffield, tcnclicontropt, tcncliremissierdet);
@@ -281,10 +254,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
-                        retd = objComservice.GetTurnBrokClilist(tcMainList);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetTurnBrokClilist(tcMainList);
@@ -311,10 +281,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 string retd = null;
                 try {
-                    if (TwoTier) {
-                        var objBLLMastChangeHistory = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
-                        retd = objBLLMastChangeHistory.InsertData(tcClientcode, dtStartDate, UserAction);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.InsertData(tcClientcode, dtStartDate, UserAction);
@@ -340,10 +307,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 string retd = null;
                 try {
-                    if (TwoTier) {
-                        var objBLLMastChangeHistory = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
-                        retd = objBLLMastChangeHistory.DeleteData(tcClientcode);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.DeleteData(tcClientcode);
@@ -368,10 +332,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
-                        retd = objComservice.GetJournalDetail(tcOptionType);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetJournalDetail(tcOptionType);
@@ -397,10 +358,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 string retd = null;
                 try {
-                    if (TwoTier) {
-                        var objBLLMastChangeHistory = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
-                        retd = objBLLMastChangeHistory.CheckClientMaster(tcClientcode);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.CheckClientMaster(tcClientcode);
@@ -429,21 +387,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 System.Collections.Generic.List<string> retd = new System.Collections.Generic.List<string>();
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
-                        // RoleButtonArrey is passed by ref and RoleButton is filled by out. Both
-                        // are instance members, not locals, so the result survives on the client
-                        // after the call. A later call on the same instance overwrites it.
-                        arString = objComservice.RoleCheck(ref RoleButtonArrey);
-                        // A null return from RoleCheck throws in the List constructor. That
-                        // exception is caught below, and retd stays the empty list.
-                        var finalretString = new System.Collections.Generic.List<string>(arString);
-                        retd = finalretString;
-                        // This runs after retd is assigned. If RoleButtonArrey is null here, the
-                        // handler gets the filled retd together with an Error, and RoleButton
-                        // keeps its earlier value.
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
 
@@ -474,10 +418,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllBrokTypeChange(CurrentUserObj);
-                        retd = objComservice.BrokTypeClientlist(tcFilter);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.BrokTypeClientlist(tcFilter);
@@ -503,10 +444,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllBrokTypeChange(CurrentUserObj);
-                        retd = objComservice.GetExchangeList(DirFileType);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetExchangeList(DirFileType);
@@ -531,10 +469,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllBrokTypeChange(CurrentUserObj);
-                        retd = objComservice.GetBrokTypeData(OptName);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetBrokTypeData(OptName);
@@ -560,10 +495,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllBrokTypeChange(CurrentUserObj);
-                        retd = objComservice.GetBrokCode();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetBrokeTypeBrokCode();
@@ -589,10 +521,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objBLLMastChangeHistory = new BLL.bllBrokTypeChange(CurrentUserObj);
-                        retd = objBLLMastChangeHistory.InsertBrokTypeData(tcfilename, flag, OptionName);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.InsertBrokTypeData(tcfilename, flag, OptionName);
@@ -618,10 +547,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 string retd = null;
                 try {
-                    if (TwoTier) {
-                        var objBLLMastChangeHistory = new BLL.bllBrokTypeChange(CurrentUserObj);
-                        retd = objBLLMastChangeHistory.ClientCodeExist(tcClientCode);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.ClientCodeExist(tcClientCode);
@@ -646,10 +572,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllBrokTypeChange(CurrentUserObj);
-                        retd = objComservice.GetClientNamelist(tcFilename);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetClientNamelist(tcFilename);
@@ -674,10 +597,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objBLLStateWiseStamp = new BLL.BLLStateWiseStamp(CurrentUserObj);
-                        retd = objBLLStateWiseStamp.getStatelookup();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getStatelookup();
@@ -703,10 +623,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.BLLStateWiseStamp(CurrentUserObj);
-                        retd = objComservice.getcommodityDet(tcExch, tcState, tcSearchCode);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getcommodityDet(tcExch, tcState, tcSearchCode);

@@ -80,12 +80,7 @@ namespace FenraTo.MasterProxy
                 // remote master service. Both paths must return the same shape so handlers work in
                 // either mode.
                 if (TwoTier)
-                {
-                    // A new business object is built per call with CurrentUserObj, so it picks up
-                    // the current user at call time.
-                    BLLStateWiseStamp objTaxMaster = new BLLStateWiseStamp(CurrentUserObj);
-                    _Result = objTaxMaster.getDisplayJvInvoicenumber(tcState, tcFromDate, tcToDate);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     // Each remote call gets its own client from ServiceFactory rather than reusing
@@ -128,10 +123,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    BLLStateWiseStamp objTaxMaster = new BLLStateWiseStamp(CurrentUserObj);
-                    _Result = objTaxMaster.getGenerateJvInvoicenumber(tcState, tcFromDate, tcToDate);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objBLLStateWiseStamp = ServiceFactory.CreateMasterClient();
@@ -175,10 +167,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    BLLStateWiseStamp objStateWiseStamp = new BLLStateWiseStamp(CurrentUserObj);
-                    _Result = objStateWiseStamp.InsertUpdateComDet(lstDetails);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objStateWiseStamp = ServiceFactory.CreateMasterClient();
@@ -218,10 +207,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    BLLStateWiseStamp objStateWiseStamp = new BLLStateWiseStamp(CurrentUserObj);
-                    _Result = objStateWiseStamp.getStateWiseStamp(ExchCode, Clientcode);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objStateWiseStamp = ServiceFactory.CreateMasterClient();
@@ -262,10 +248,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    BLLStateWiseStamp objStateWiseStamp = new BLLStateWiseStamp(CurrentUserObj);
-                    _Result = objStateWiseStamp.SetStateWiseStamp(lstState, ExchCode, lClientDet);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objStateWiseStamp = ServiceFactory.CreateMasterClient();
@@ -309,16 +292,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    BLLBranchGrpMaster objBranchGrp = new BLLBranchGrpMaster(CurrentUserObj);
-                    // In two-tier mode the role buttons come back by ref into the shared
-                    // RoleButtonArrey member and are then copied into RoleButton. If the array
-                    // comes back null, the List constructor throws, and that failure is reported
-                    // through Error.
-                    res = objBranchGrp.getBranchGrpMaster(OptionName, ref RoleButtonArrey, ref lcResult);
-
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -367,11 +341,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    BLLBranchGrpMaster objBranchGrp = new BLLBranchGrpMaster(CurrentUserObj);
-                    _Result = objBranchGrp.InsertBrGroup(tcCtclBrCode, tcAdminGrpCode, OptionName, tcAction);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -409,11 +379,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    BLLBranchGrpMaster objBranchGrp = new BLLBranchGrpMaster(CurrentUserObj);
-                    _Result = objBranchGrp.DelBranchGrp(tcCtclBrCode, OptionName);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -450,11 +416,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    BLLCTCLIPMaster objBranchGrp = new BLLCTCLIPMaster(CurrentUserObj);
-                    _Result = objBranchGrp.getCTCLIPMaster(tcOptionName);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -494,11 +456,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    BLLCTCLIPMaster objBranchGrp = new BLLCTCLIPMaster(CurrentUserObj);
-                    _Result = objBranchGrp.SaveCTCLIPMast(tcOptionName, tcAction, tcIpAddr, tcBranchCode);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -535,10 +493,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllCategoryMaster objTaxMaster = new bllCategoryMaster(CurrentUserObj);
-                    _Result = objTaxMaster.InsertUpdateAppPerson(Noptionprovider, Cregionhead, Crmchead, Cceohead, Cstockhead, UserAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objTaxMaster = ServiceFactory.CreateMasterClient();
@@ -579,10 +534,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllCategoryMaster objRet = new bllCategoryMaster(CurrentUserObj);
-                    _Result = objRet.InsertUpdateChqRetMaster(returncode, statusI, statusII, statusIII, Finalstatus, DefaultStatus, UserAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objRet = ServiceFactory.CreateMasterClient();
@@ -619,13 +571,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllInstrumentMaster objChqBox = new bllInstrumentMaster(CurrentUserObj);
-                    // As with the branch groups, the ref array is copied into RoleButton, and a
-                    // null array surfaces as an error through Error.
-                    _Result = objChqBox.getChequeBounceBoxMaster(ref RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objChqBox = ServiceFactory.CreateMasterClient();
@@ -667,10 +613,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllInstrumentMaster objChqBox = new bllInstrumentMaster(CurrentUserObj);
-                    _Result = objChqBox.InsertUpdateChqBox(cboxseries, nboxfull, ntotalentriesallowed, UserAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objChqBox = ServiceFactory.CreateMasterClient();
@@ -713,14 +656,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllPOAIDMaster objSubProduct = new bllPOAIDMaster(CurrentUserObj);
-                    // The business-layer method here is GetSubProductMaster with a capital G, and
-                    // its ref arguments follow the inputs. The remote method puts its out
-                    // parameters first.
-                    _Result = objSubProduct.GetSubProductMaster(RecordNum, AllRecords, tcOptionType, ref vCount, ref RoleButtonArrey);
-                    RoleButton = new List<string>(RoleButtonArrey);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objSubProduct = ServiceFactory.CreateMasterClient();
@@ -765,11 +701,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllPOAIDMaster objSubProduct = new bllPOAIDMaster(CurrentUserObj);
-                    _Result = objSubProduct.GetSubProductDetails(vSubProductParam, UserAction);
-
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objSubProduct = ServiceFactory.CreateMasterClient();
@@ -811,10 +743,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllCompBookTyp objComGroup = new bllCompBookTyp(CurrentUserObj);
-                    _Result = objComGroup.getCouriermaster(tcOrdercriteria, tcMainstring);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objComGroup = ServiceFactory.CreateMasterClient();
@@ -852,10 +781,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllCompBookTyp objComGroup = new bllCompBookTyp(CurrentUserObj);
-                    _Result = objComGroup.getCourierGridDetails(tcCourierCode, tdCourierdate); ;
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objComGroup = ServiceFactory.CreateMasterClient();
@@ -894,10 +820,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllCompBookTyp objComGroup = new bllCompBookTyp(CurrentUserObj);
-                    _Result = objComGroup.InsertUpCorierDispatch(CourierFile);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objComGroup = ServiceFactory.CreateMasterClient();
@@ -937,10 +860,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllSpanPickupMaster objBranchGrp = new bllSpanPickupMaster(CurrentUserObj);
-                    _Result = objBranchGrp.getSpanPickUpDetails();
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -979,10 +899,7 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                {
-                    bllSpanPickupMaster objSpanPickup = new bllSpanPickupMaster(CurrentUserObj);
-                    _Result = objSpanPickup.ChargeCodeSearch(tcmainstring);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     MasterServiceClient objSpanPickup = ServiceFactory.CreateMasterClient();

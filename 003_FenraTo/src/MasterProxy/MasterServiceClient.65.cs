@@ -67,11 +67,7 @@ namespace FenraTo.MasterProxy {
                 try {
                     // When TwoTier is set, the business layer runs in this process under the
                     // current user. Otherwise the same operation goes to the remote service.
-                    if (client.TwoTier) {
-                        // This path passes a null record number and true for all records, while
-                        // the remote path passes the caller's vRecordnumber and AllRecords.
-                        result.mResult = new BLL.bllSpanPickupMaster(client.CurrentUserObj).SpanPickupExcel(default(System.Nullable<int>), true, ref result.vCount);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         // A new service client is obtained for every request; no channel is kept
                         // on this object between calls.
@@ -128,11 +124,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        // The list is passed as is. Whatever the business layer or service does to
-                        // it is visible to the caller, who still holds the same reference.
-                        result.mResult = new BLL.bllSpanPickupMaster(client.CurrentUserObj).ModifySpanData(_lstSpanData, UserOperation, oldChargCode);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.ModifySpanData(_lstSpanData, UserOperation, oldChargCode);
@@ -183,11 +175,7 @@ namespace FenraTo.MasterProxy {
                 // 0.
                 result.vCount = 0;
                 try {
-                    if (client.TwoTier) {
-                        // The local layer returns the count through ref and the service returns it
-                        // through out. Both land in the same Completion field.
-                        result.mResult = new BLL.bllSpanPickupMaster(client.CurrentUserObj).SpanPickupData(vRecordnumber, AllRecords, ref result.vCount);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.SpanPickup(out result.vCount, vRecordnumber, AllRecords);
@@ -234,15 +222,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        // The local layer fills the client's RoleButtonArrey by ref. The list
-                        // below is then built from it.
-                        result.mResult = new BLL.bllSpanPickupMaster(client.CurrentUserObj).getSpanPickup(tcChargeCode, ref client.RoleButtonArrey);
-                        // The List constructor throws ArgumentNullException when the array is
-                        // null. The catch below turns that into the reported exception, with
-                        // mResult already set.
-                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         // On the remote path the service's out value is written straight into the
@@ -298,15 +278,7 @@ namespace FenraTo.MasterProxy {
                 result.mResult = null;
                 result.vCount = 0;
                 try {
-                    if (client.TwoTier) {
-                        // Both the count and the role button array come back by ref from the local
-                        // layer in a single call.
-                        result.mResult = new BLL.bllDpMaster(client.CurrentUserObj).GetBrokerDetails(vRecordnumber, AllRecords, tcOptionType, ref result.vCount, ref client.RoleButtonArrey);
-                        // This copies the array, so later changes to RoleButtonArrey do not alter
-                        // the list the handler receives. A null array throws here and is reported
-                        // as the exception.
-                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         // The out arguments come first in the service signature, ahead of the
@@ -351,9 +323,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllDpMaster(client.CurrentUserObj).GetBrokerAccCriteria(searchCriteria);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getBrokerAccCriteria(searchCriteria);
@@ -404,12 +374,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        // The five arguments are passed unchanged, in the same order on both
-                        // paths. Reordering them on one path only would send the values into the
-                        // wrong parameters.
-                        result.mResult = new BLL.bllDpMaster(client.CurrentUserObj).getBrokerDetails(tcMainString, tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getBrokerDetails(tcMainString, tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
@@ -454,9 +419,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllDpMaster(client.CurrentUserObj).UpdateBrokerMaster(vDpMaster, useraction);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.UpdateBrokerMaster(vDpMaster, useraction);
@@ -499,9 +462,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllScripSpecificValuation(client.CurrentUserObj).getScripvaluation(param);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getScripvaluation(param);
@@ -544,9 +505,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllScripSpecificValuation(client.CurrentUserObj).Saveclientscripval(listScrip);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.Saveclientscripval(listScrip);
@@ -589,9 +548,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllScripSpecificValuation(client.CurrentUserObj).ImportScripFile(fileName);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.ImportScripFile(fileName);
@@ -634,9 +591,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).getClientBrokDetails(param);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getClientBrokDetails(param);
@@ -680,12 +635,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        // This path fills RoleButtonArrey but then sets RoleButton to a new empty
-                        // list. On the local path the handler therefore receives no role buttons.
-                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).getproductCode(tcOptionType, ref client.RoleButtonArrey);
-                        client.RoleButton = new System.Collections.Generic.List<string>();
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         // On the remote path RoleButton takes whatever the service returns.
@@ -726,9 +676,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).getBrokCode();
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getBrokCode();
@@ -769,9 +717,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).getExtraChargesCode();
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getExtraChargesCode();
@@ -814,9 +760,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).SaveBrokVariatn(fileName);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.SaveBrokVariatn(fileName);
@@ -859,9 +803,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).SaveExtraVariatn(fileName);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.SaveExtraVariatn(fileName);
@@ -903,12 +845,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllInstrumentMaster(client.CurrentUserObj).getHSNDetails(ref client.RoleButtonArrey);
-                        // As with the other role button reads, a null array throws in the List
-                        // constructor and the catch reports it.
-                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getHSNDetails(out client.RoleButton);
@@ -963,12 +900,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        // The codes and percentages are passed as double, in this fixed order, on
-                        // both paths. Swapping two of the percentages still compiles but stores
-                        // them under the wrong tax.
-                        result.mResult = new BLL.bllInstrumentMaster(client.CurrentUserObj).InsertHSNDetails(nHSNCode, nSACCode, nCGSTPercent, nSGSTPercent, nIGSTPercent, nUGSTPercent, UserAction);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.InsertHSNDetails(nHSNCode, nSACCode, nCGSTPercent, nSGSTPercent, nIGSTPercent, nUGSTPercent, UserAction);
@@ -1016,12 +948,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        // lnRecNo is a double even though it is a record number. Only whole values
-                        // address a record unambiguously.
-                        result.mResult = new BLL.bllSpanShortfallMasterDetails(client.CurrentUserObj).GetDetail(tcChargeCode, lnRecNo, tcCalledFor, ref client.RoleButtonArrey);
-                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.GetDetail(tcChargeCode, lnRecNo, tcCalledFor, out client.RoleButton);
@@ -1066,9 +993,7 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        result.mResult = new BLL.bllSpanShortfallMasterDetails(client.CurrentUserObj).SetSpanshortper(_List, tcUseraction);
-                    }
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.SetSpanshortper(_List, tcUseraction);

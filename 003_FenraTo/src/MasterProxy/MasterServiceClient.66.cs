@@ -17,9 +17,7 @@ namespace FenraTo.MasterProxy {
                 try {
                     // TwoTier selects in-process business logic against the database; otherwise
                     // the call goes through a freshly created service client.
-                    if (asbw.TwoTier) {
-                        outcome.mResult = new BLL.bllSpanShortfallMasterDetails(asbw.CurrentUserObj).Chargecodedet(tcChargeCode);
-                    } else {
+                    if (asbw.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.Chargecodedet(tcChargeCode);
                     }
@@ -66,16 +64,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // The business layer fills RoleButtonArrey by ref, and RoleButton is
-                        // rebuilt from it, so both paths leave RoleButton holding the latest role
-                        // buttons.
-                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).getTerm(tcterminalcode, lnRecNo, tcCalledFor, ref Client.RoleButtonArrey, tcoptname);
-                        // This copy runs only if getTerm returns normally. After an exception
-                        // RoleButton keeps the value from an earlier call, and Raise still passes
-                        // that stale list to the handler.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         // The remote path writes the out value straight into Client.RoleButton.
                         // Calls on other threads that write the same field can overwrite each
@@ -124,9 +113,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).setTerm(o, tcUseraction, tcoptname, splitmodify, _LoginMessageMaster);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.setTerm(o, tcUseraction, tcoptname, splitmodify, _LoginMessageMaster);
                     }
@@ -161,9 +148,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllClientInformation(Client.CurrentUserObj).getUserdefinedModirec(tcClientCode);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getUserdefinedModirec(tcClientCode);
                     }
@@ -199,9 +184,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllClientInformation(Client.CurrentUserObj).UpdateCluserdefined(tcClientCode, muserdefined);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.UpdateCluserdefined(tcClientCode, muserdefined);
                     }
@@ -238,9 +221,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllmutualfundSM(Client.CurrentUserObj).getMFscripexchange(vmutualfsm);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getMFscripexchange(vmutualfsm);
                     }
@@ -278,12 +259,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        // RoleButtonArrey is passed by ref and then copied into RoleButton; an
-                        // exception skips the copy, leaving the old list in place.
-                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).insertfilefetch(lnRecNo, tcCalledfor, ref Client.RoleButtonArrey, CurrCRUDState);
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         // The remote out parameter writes Client.RoleButton directly, the same
                         // shared field used by the terminal and state-account lookups.
@@ -322,9 +298,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).insertfiledirect(filedirec, UserAction);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.insertfiledirect(filedirec, UserAction);
                     }
@@ -359,9 +333,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllHirerchymaster(Client.CurrentUserObj).GetStateGstAccDet(tcMainstring);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.GetStateGstAccDet(tcMainstring);
                     }
@@ -396,9 +368,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllHirerchymaster(Client.CurrentUserObj).SaveStateGstAcc(param);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.SaveStateGstAcc(param);
                     }
@@ -440,12 +410,7 @@ namespace FenraTo.MasterProxy {
                 // exception.
                 outcome.vCount = 0;
                 try {
-                    if (Client.TwoTier) {
-                        // The local path takes vCount and the role array by ref, and the copy into
-                        // RoleButton follows only on success.
-                        outcome.mResult = new BLL.bllHirerchymaster(Client.CurrentUserObj).GetStateAccDetails(RecordNum, AllRecords, tcOptionType, tcOptionName, ref outcome.vCount, ref Client.RoleButtonArrey);
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         // The remote signature puts the two out parameters first, unlike the local
                         // one, so argument order differs between the two paths.
@@ -489,9 +454,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllBusinessIntel(Client.CurrentUserObj).getUnMarkPledgeStock(tcPledgeCode, tcScripCode, tcincludemarginacc, tcclearbalance);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getUnMarkPledgeStock(tcPledgeCode, tcScripCode, tcincludemarginacc, tcclearbalance);
                     }
@@ -526,9 +489,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllBusinessIntel(Client.CurrentUserObj).SaveUnMarkPledgeStock(lstUnMkPledgeStk);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.SaveUnMarkPledgeStock(lstUnMkPledgeStk);
                     }
@@ -566,11 +527,7 @@ namespace FenraTo.MasterProxy {
                 outcome.mResult = null;
                 outcome.Count = 0;
                 try {
-                    if (Client.TwoTier) {
-                        // Combo is passed as given to both paths; Count comes back by ref locally
-                        // and by out remotely.
-                        outcome.mResult = new BLL.bllPoacategory(Client.CurrentUserObj).getContentBranchFamily(vRecordnumber, AllRecords, Combo, ref outcome.Count);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getContentBranchFamily(vRecordnumber, AllRecords, Combo, out outcome.Count);
                     }
@@ -610,9 +567,7 @@ namespace FenraTo.MasterProxy {
                 // and not a stale one.
                 outcome.RoleButton = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).getrmscatlookup(rmscat, ref outcome.RoleButton);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getrmscatlookup(rmscat, out outcome.RoleButton);
                     }
@@ -650,9 +605,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).setrmscatlookup(rmscat, tcUseraction, listselected);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.setrmscatlookup(rmscat, tcUseraction, listselected);
                     }
@@ -686,9 +639,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).getrmschildcat();
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getrmschildcat();
                     }
@@ -724,9 +675,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).setrmschildcat(rmschild, tcUseraction);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.setrmschildcat(rmschild, tcUseraction);
                     }
@@ -762,9 +711,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllBusinessIntel(Client.CurrentUserObj).submodifyPledge(lstsubmodifypledge);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.submodifyPledge(lstsubmodifypledge);
                     }
@@ -799,9 +746,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllBusinessIntel(Client.CurrentUserObj).SaveModifyPledgeeCode(lstUnMkPledgeStk);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.SaveModifyPledgeeCode(lstUnMkPledgeStk);
                     }
@@ -838,9 +783,7 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) {
-                        outcome.mResult = new BLL.bllClientInformation(Client.CurrentUserObj).CheckDuplicateValue(vDuplicateValue, vCheckFor);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.CheckDuplicateValue(vDuplicateValue, vCheckFor);
                     }

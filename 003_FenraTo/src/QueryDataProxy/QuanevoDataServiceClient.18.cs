@@ -44,9 +44,7 @@ namespace FenraTo.QueryDataProxy
                     // for CurrentUserObj. Otherwise it goes to a fresh data-service client created
                     // for this call.
                     if (TwoTier == true)
-                    {
-                        mResult = (Model.clsZipFile)new BLL.bllStockRecoBenToDel(CurrentUserObj).Stockreco(tdPayindate, tnAngleselection, tdAuctionPayindate, tdCloseoutdate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
 
@@ -94,11 +92,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    {
-                        // The local and remote paths receive the same arguments in the same order.
-                        // Keep both lists in step when a parameter is added.
-                        mResult = (Model.clsZipFile)new BLL.bllStockRecoBenToDel(CurrentUserObj).StockrecoBreakup(tdPayindate, tnAngleselection, tcClientcode, tcBranchcode, tcScripcode, tdAuctionPayindate, tdCloseoutdate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
 
@@ -141,11 +135,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    {
-                        // The local business layer returns the file name through a ref parameter,
-                        // in the position after tcFinancialYear.
-                        mResult = (Model.clsZipFile)new BLL.bllRelRiskFact(CurrentUserObj).RelRiskFact(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatacriteria, tcFirmFilter, tnBalancemargin, tnProductgroup, tnClitypeusd, tnProdtypeusd, tnBdrcodeusd, tnClicatusd, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tnIncludemargin, tdCommoditydate, tcComFirmnumber, tnSchemeper, p_Opt, tnDelayedpaycharges, tnDpCharges, tdDpStartdate, tdDpenddate, tnBentopoolcharge, tnIntercharge, tnOffmarket, tdMarketdate, tnInpercentage, tnBothside, tnPerscriponlyonce, tcDematfilter, tnExcludepoa, tcFinancialYear, ref lcXmlFileName, tnLoginFirm, tnSpanchargecode, tnFuturereceipt, tdSpandate, tnIgnorecusaaccount, tnIgnorePoabenefitflag, tnage, tnDeducttodayqty, tdPoadate, tnIgnoreFundedstocks, tnExcludeSebimtfledgerbalance);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -189,9 +179,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    {
-                        mResult = (Model.clsZipFile)new BLL.bllRelRiskFact(CurrentUserObj).RelRiskFactBreakup(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatacriteria, tcFirmnumber, tnBalancemargin, tnProductgroup, tcClientcode, tcBranchcode, tdCommoditydate, tcComFirmnumber, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tnIncludemargin, tdSpandate, tnIgnorecusaaccount, tnAboveage, tnIgnorePoabenefitflag, tdPoadate, tnIgnoreFundedstocks);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -232,12 +220,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    {
-                        // The local business method is named getExchangeDetails while the service
-                        // method is GetExchangeDetails. Both are reached through the same argument
-                        // pair.
-                        mResult = (Model.clsZipFile)new BLL.bllRelRiskFact(CurrentUserObj).getExchangeDetails(tdTransactiondate, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -274,9 +257,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    {
-                        mResult = (Model.clsZipFile)new BLL.bllRelRiskFact(CurrentUserObj).getFormAssignSetting(tdTransactiondate, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -313,9 +294,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    {
-                        mResult = (Model.clsZipFile)new BLL.bllRelRiskFact(CurrentUserObj).GetDates(tdTransactiondate, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -353,11 +332,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    {
-                        // In two-tier mode the local GetStockLimit method supplies the result that
-                        // the service exposes as SaveStockLimitFile.
-                        mResult = (string)new BLL.bllRelRiskFact(CurrentUserObj).GetStockLimit(tcFirmnumber, tcFilename, tdStartdate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -412,12 +387,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    {
-                        // p_Error goes in by ref, so the caller's original value reaches the
-                        // business layer and can be overwritten. Whatever it holds after the call
-                        // is reported.
-                        mResult = (Model.clsZipFile)new BLL.bllMarRiskMonitor(CurrentUserObj).MarginFundingriskfactor(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatastring, tcUserid, tcUserpass, tcDatacriteria, tcFirmnumber, tnBalancemargin, tnProductgroup, tnLoginFirmSetting, lcXmlFileName, tcFinancialyear, OptionType, tnFuturereceipt, tnExcludeSuspendedscrip, tdSpandate, tnIgnorePoabenefitflag, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tnIncludemargin, tnTransfermodeclearance, tnIgnoreAdhoc, ref p_Error, ref ExpFileDet, tlCallingfromDashBoard, tcClientcode, tnIgnorecusaaccount, tnage, tnIgnorePOAValuation, tnDeducttodayqty, tdPoadate, ref lcExpXmlFileName, tnIgnoreCashVarmargin, tnExcludeSebimtfledgerbalance);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
 

@@ -16,9 +16,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllDematCharges(CurrentUserObj).bllBenChargesFill();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -55,9 +53,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllMarRiskMonitor(CurrentUserObj).CreateTable();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -133,9 +129,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        Result = new BLL.BLLClientwiseBrokerage(CurrentUserObj).getBrokerageDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -173,9 +167,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLClientwiseBrokerage(CurrentUserObj).getBrokerage(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcTransactiontype, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, lcFirmFilter, tnEntireproduct, tcProductfilter, lcReportOutput, OptionType, "", "");
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -213,9 +205,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLClientwiseBrokerage(CurrentUserObj).getDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcTransactiontype, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, lcFirmFilter, lcProductFilter, ctxtFileName, tnCopies, gcTelnoFen, lcReportOutput, gcSetupDate, gcSetupTime, lcReportNo, lcReportSelect, tnEntireproduct, tcProductfilter, OptionType, tcStartclientname, tcEndclientname);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -253,9 +243,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLNbfcExpo(CurrentUserObj).getNbfcscripDetails(tnDatasessionid, tdStartdate, tdEnddate, tdMarketdate, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcMainstring, tcSubstring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -293,9 +281,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        Result = new BLL.BLLNbfcExpo(CurrentUserObj).getNbfcDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -333,9 +319,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLNbfcExpo(CurrentUserObj).getDosFile(tnDatasessionid, tdStartdate, tdEnddate, tdMarketdate, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcMainstring, tcSubstring, p_XmlFileName, ctxtFileName, tnCopies, gcTelnoFen, gcSetupDate, gcSetupTime);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -373,9 +357,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.BLLClientwiseBrokerage(CurrentUserObj).getClientlisttable(tnAngleselection, lcFilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -413,9 +395,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBranchwise(CurrentUserObj).getBranchExpense(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcFirmfilter, tcoptnname, PreFinancialYear);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -453,9 +433,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
 				    if (TwoTier) 
-				    {
-                        mResult = new BLL.bllBranchwise(CurrentUserObj).getExpenDetails();
-				    }
+				    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 				    else 
 				    {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -492,9 +470,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBranchwise(CurrentUserObj).getDosBranchExpnFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcFirmfilter, ctxtFileName, tnCopies, gcTelnoFen, gcSetupDate, gcSetupTime, lcReportType, PreFinancialYear);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -532,9 +508,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllCashSegmentCumulative(CurrentUserObj).getCashSegmentFill(_OptionType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -574,9 +548,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllCashSegmentCumulative(CurrentUserObj).getCashCumulativeDetails(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, EntireAccounts, tnReportOutType, IncludeCharges, tnExcludeOptionsbf, ref tcOutputfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();

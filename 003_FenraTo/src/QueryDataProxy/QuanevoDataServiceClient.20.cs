@@ -10,9 +10,7 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile mResult = null;
                 string tcFullFilePath = string.Empty;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashPlustTransDetails(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcCashTransactiontype, tcFoTransactiontype, tlIgnorebroughtforward, tcClientfilter, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, ref tcFullFilePath);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashPlustTransaction(out tcFullFilePath, tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcCashTransactiontype, tcFoTransactiontype, tlIgnorebroughtforward, tcClientfilter, tcFirmFilter, tcProductfilter, tcScripFilter, OptType);
                     }
@@ -38,9 +36,7 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile _ClientDet = null;
                 string p_OutFile = string.Empty;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashSegmentClientList(_Angleselection, _Ordercriteria, _MainString, _tcFirmFilter);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashSegClientList(_Angleselection, _Ordercriteria, _MainString, _tcFirmFilter);
                     }
@@ -67,9 +63,7 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile _ClientDet = null;
                 string p_OutFile = string.Empty;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashSegmentClientPDFList(_Angleselection, _Ordercriteria, _MainString, _tcFirmFilter, ref _ClientDet, ref p_OutFile);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashSegmentClientPDFList(out _ClientDet, out p_OutFile, _Angleselection, _Ordercriteria, _MainString, _tcFirmFilter);
                     }
@@ -94,9 +88,7 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.BLLClientwiseBrokerage(client.CurrentUserObj).getcompanylisttable(tnAngleselection, lcFilter);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCompanylisttable(tnAngleselection, lcFilter);
                     }
@@ -119,9 +111,7 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getTransactionDetailsDosFile(ClientCode, objCashPlusFilterCriteria, _listParam, tnReportOutType);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getGlobalNetPostionDosReport(ClientCode, objCashPlusFilterCriteria, _listParam, tnReportOutType);
                     }
@@ -144,9 +134,7 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashSegmentDosFile(ClientCode, objCashSegmentFilterCriteria, _listParam, _ClientList, vClientListFileName);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashSegmentDosReport(ClientCode, objCashSegmentFilterCriteria, _listParam, _ClientList, vClientListFileName);
                     }
@@ -170,9 +158,7 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashSegmentCostBasisDos(ClientCode, objCashSegmentFilterCriteria, _listParam, _ClientList);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashSegCostBasisDosReport(ClientCode, objCashSegmentFilterCriteria, _listParam, _ClientList);
                     }
@@ -195,9 +181,7 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashSegmentCostBasis(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcClientfilter, tcSubstring, tchavingfilter, tcFirmFilter, tnMarkethistory, tdMarketdate, tcProductfilter, tnShowpendingtrades);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashSegmentCostBasisDetails(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcClientfilter, tcSubstring, tchavingfilter, tcFirmFilter, tnMarkethistory, tdMarketdate, tcProductfilter, tnShowpendingtrades);
                     }
@@ -220,9 +204,7 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getJobbingDelivery(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmFilter, OptType);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getJobbingDelivery(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmFilter, OptType);
                     }
@@ -246,9 +228,7 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile mResult = null;
                 string vXmlFileName = string.Empty;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllFirmIntialMarginExposureCalculation(client.CurrentUserObj).derpossummary(tnDatasessionid, tcExchangecode, tcBooktypecode, tnVallan, tdTransactiondate, tcDbfalias, tnAngleselection, tcBackend, tnOnlyfofa, tdFinancedate, tnExcludebillspan, tlFamily, tnOnlyviolation, tnViolationamount, tcOrderdataby, tnIgnoresubbroker, tnClienttrades, tnFoStocks, tnMarginstock, tcSettlementfilter, tnIlliquidpickup, tdIlliquiddate, tnAllSms, tnCorporateCollateralfactor, ref vXmlFileName, tnPickupltp, tdMarketdate);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.derpossummary(out vXmlFileName, tnDatasessionid, tcExchangecode, tcBooktypecode, tnVallan, tdTransactiondate, tcDbfalias, tnAngleselection, tcBackend, tnOnlyfofa, tdFinancedate, tnExcludebillspan, tlFamily, tnOnlyviolation, tnViolationamount, tcOrderdataby, tnIgnoresubbroker, tnClienttrades, tnFoStocks, tnMarginstock, tcSettlementfilter, tnIlliquidpickup, tdIlliquiddate, tnAllSms, tnCorporateCollateralfactor, tnPickupltp, tdMarketdate);
                     }
@@ -273,9 +253,7 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile mResult = null;
                 string tcRiskfile = string.Empty;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllFirmIntialMarginExposureCalculation(client.CurrentUserObj).OmnenowRisklimitfile(tcFilepath, tcDeposxmlfile, tcVersionnumber, tlOmnesysfile, tcExchangeoperation, tnIgnoreProvider, ref tcRiskfile);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.OmnenowRisklimitfile(out tcRiskfile, tcFilepath, tcDeposxmlfile, tcVersionnumber, tlOmnesysfile, tcExchangeoperation, tnIgnoreProvider);
                     }
@@ -299,9 +277,7 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllFirmIntialMarginExposureCalculation(client.CurrentUserObj).DosFONOPLFileCreation(cZipFileName, calledFor, tnCopies, CompName, TranDate, LedgerDate, Exchange, OutputFileName);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.DosFONOPLFileCreation(cZipFileName, calledFor, tnCopies, CompName, TranDate, LedgerDate, Exchange, OutputFileName);
                     }
@@ -325,9 +301,7 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile mResult = null;
                 int nCclposting = 0;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllBillSummary(client.CurrentUserObj).Billsummary(tcBackend, tnDatasessionid, tcDbfalias, tnIncludejv, tnAngleselection, tcBillsumfilter, tcLedgersumfilter, tdLedgerdate, tnClearbalance, tdTransactiondate, ref nCclposting, false);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.BillSummary(tcBackend, tnDatasessionid, tcDbfalias, tnIncludejv, tnAngleselection, tcBillsumfilter, tcLedgersumfilter, tdLedgerdate, tnClearbalance, tdTransactiondate, out nCclposting);
                     }
@@ -351,9 +325,7 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllBillSummary(client.CurrentUserObj).DosBillSum(cZipFileName, calledFor, tnCopies, CompName, TranDate, LedgerDate);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.DosBillSumFileCreation(cZipFileName, calledFor, tnCopies, CompName, TranDate, LedgerDate);
                     }
@@ -376,9 +348,7 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) {
-                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getPortfolioposition(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tcBackend, tcMainstring, tcSubstring, tcClientfilter, tnMarkethistory, tdMarketdate, tcFirmfilter, OptType);
-                    } else {
+                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getPortfolioposition(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tcBackend, tcMainstring, tcSubstring, tcClientfilter, tnMarkethistory, tdMarketdate, tcFirmfilter, OptType);
                     }

@@ -16,10 +16,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllCashSegmentCumulative objCashSegmentCumulative = new BLL.bllCashSegmentCumulative(this.CurrentUserObj);
-                        objClientInfoResult = objCashSegmentCumulative.getPortfolioDosFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tcBackend, tcMainstring, tcSubstring, tcClientfilter, tnMarkethistory, tdMarketdate, tcFirmfilter, tnFileType, tncopies, tcfilename, tcOptionType, tcCriteria, ref OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -47,10 +44,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllIntialMarginStatement objInitialMarginStatement = new BLL.bllIntialMarginStatement(this.CurrentUserObj);
-                        objClientInfoResult = objInitialMarginStatement.getExchProductDetails(tdTransactiondate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -81,10 +75,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllIntialMarginStatement objInitialMarginStatement = new BLL.bllIntialMarginStatement(this.CurrentUserObj);
-                        objClientInfoResult = objInitialMarginStatement.LoadIntiakMarginGrid(tcInitialMarginParam);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -115,10 +106,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllIntialMarginStatement objInitialMarginStatement = new BLL.bllIntialMarginStatement(this.CurrentUserObj);
-                        objClientInfoResult = objInitialMarginStatement.getClientList(_Angleselection, _Ordercriteria,_Fostring,_StartClientCode, _EndClientCode, _StartClientName, _EndClientName, _ClientFilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -150,10 +138,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllIntialMarginStatement objInitialMarginStatement = new BLL.bllIntialMarginStatement(this.CurrentUserObj);
-                        objClientInfoResult = objInitialMarginStatement.getDosInitialmargin(tcInitialMarginParam, tcfilename, tncopies, tnFileType, OptionTyp, ref OutputType,1);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -181,10 +166,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllstocklimitviolation objLimitstocklimitviolation = new BLL.bllstocklimitviolation(this.CurrentUserObj);
-                        objClientInfoResult = objLimitstocklimitviolation.getStocklimitViolationDosFile(tcfirmnumber, tdPOAdate, tnIgnorefirm, tcNBFCfirmnumber, txtfilename, tnCopies, tcTelnofen, tnAscenorder, tcOrderwise, tnTurnover, tcOutputType,tcPoadate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -212,10 +194,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllstocklimitviolation objLimitstocklimitviolation = new BLL.bllstocklimitviolation(this.CurrentUserObj);
-                        objClientInfoResult = objLimitstocklimitviolation.getNBFCScripExpo(tcfirmnumber, tdPOAdate, tnIgnorefirm,tcNBFCfirmnumber,tnAscendingorder, tcOrderwise);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -243,10 +222,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllstocklimitviolation objLimitstocklimitviolation = new BLL.bllstocklimitviolation(this.CurrentUserObj);
-                        objClientInfoResult = objLimitstocklimitviolation.GetFirm(ref RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -274,10 +250,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllInterSettlementTransfer objBllInterSettlementTransfer = new BLL.bllInterSettlementTransfer(this.CurrentUserObj);
-                        objClientInfoResult = objBllInterSettlementTransfer.GetExchanges();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -305,10 +278,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllBillDataGeneration objBllBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
-                        objClientInfoResult = objBllBillDataGeneration.getSavedSettlements();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -336,10 +306,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
-                        objClientInfoResult = objBillDataGeneration.getSelectionDetails(ref RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -368,10 +335,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
-                        objClientInfoResult = objBillDataGeneration.getSettlementMaster(tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, ref nCommodity);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -399,10 +363,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
-                        objClientInfoResult = objBillDataGeneration.getJVDetails(_FilterCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -430,10 +391,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
-                        objClientInfoResult = objBillDataGeneration.getClientInfo(_Filter, _AngleSelection);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -461,10 +419,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
-                        objClientInfoResult = objBillDataGeneration.getBillPrefix(_MainFilter, _SubFilter, _AngleSelection);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -492,10 +447,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
-                        objClientInfoResult = objBillDataGeneration.ExecuteProcedures(objBillDataGenerationEntity, true);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -522,10 +474,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
-                        objBillDataGeneration.Execute_ContractNumber(objBillDataGenerationEntity);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -553,10 +502,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllValidateBillDataGeneration objBillDataGeneration = new BLL.bllValidateBillDataGeneration(this.CurrentUserObj);
-                        objClientInfoResult = objBillDataGeneration.ValidateBillDataGeneration(_objBillDataGenerationEntity, true);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -584,10 +530,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllValidateBillDataGeneration objBillDataGeneration = new BLL.bllValidateBillDataGeneration(this.CurrentUserObj);
-                        objClientInfoResult = objBillDataGeneration.GlobalBillDataGeneration(_objBillDataGenerationEntity);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -615,10 +558,7 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        BLL.bllBillDataGeneration objbill = new BLL.bllBillDataGeneration(this.CurrentUserObj);
-                        objClientInfoResult = objbill.CreateXMLfile(objByte);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();

@@ -22,9 +22,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllTransactions(CurrentUserObj).getTransactionDosFile(ClientCode, objNotionalPrfLossFilterCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -56,9 +54,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllTransactions(CurrentUserObj).GetTxnReportName(objNotionalProfitLoss);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -93,9 +89,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBrokTally(CurrentUserObj).getAutobooktypetransfer(tnAngleSelection, tcMainDematsettlementfilter, tcCashsettlementfilter, tcNodelsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcExCashSettlementfilter,out tcFileName1,out tcFileName2, tdTransactionDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -128,9 +122,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBrokTally(CurrentUserObj).SaveAutobooktypetransfer(tcDelFilename, tcToBeDelFilename, tdExecutionDate, tdDoExecutionDate, tdTransactionDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -162,9 +154,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBrokTally(CurrentUserObj).getExchObligationData(loExchange, loSegmentPermitted, loExchangeOperation, tdStartDate, tdEndDate, lnIncludeCustodian, WapOperation);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -195,9 +185,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBrokTally(CurrentUserObj).getExchObligationDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -229,9 +217,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBrokTally(CurrentUserObj).getBranchDetails(tnOptionType, out RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -263,9 +249,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBrokTally(CurrentUserObj).getBrokTally(tdTransactiondate, tcBillfilter, tcLedgerfilter, tcBranchfilter, tnAngleselection, tcCashfilter, tcFofilter, tnIncludecustodian);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -297,9 +281,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBrokTally(CurrentUserObj).getBrokTallyDosFile(objBrokTallyCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -332,9 +314,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBrokTally(CurrentUserObj).GetBrokTallyReportNameBll(objBrokTallyCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -366,9 +346,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllUltimateStatusDelivery(CurrentUserObj).getGeneralUltimateStatusDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -399,10 +377,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllUltimateStatusDelivery(CurrentUserObj).getNetFinalDelivery(tnAngleselection, tcFirmFilter, tdStartdate, tnProductgroup, tcClientfilter, tcScripfilter,
-                        tnLoginfirm, _ProductFilter, tnOnlymismatch, IsDashBoad);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -435,9 +410,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllUltimateStatusDelivery(CurrentUserObj).getNetFinalClientList(_Angleselection, _Ordercriteria, _MainString, tdPoadate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -468,9 +441,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllUltimateStatusDelivery(CurrentUserObj).getUltimateDosFile(ClientCode, objUltimateStatusDeliveryCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -501,9 +472,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientSpanMargin(CurrentUserObj).getClientSpanMargin(Transactiondate, Angleselection, Clientfilter, Scripfilter, Mainstring, Previousdate, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tlBrowseData);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -534,9 +503,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientSpanMargin(CurrentUserObj).getSpanMarginDosFile(ClientCode, objClientSpanMarginCriteria, tlBrowseData);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -567,9 +534,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientSpanMargin(CurrentUserObj).getSettleDtls(tcExchange, tdTransactiondate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -600,9 +565,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllClientSpanMargin(CurrentUserObj).getClientSpanClientList(_Angleselection, _MainString, _ClientCode, _ScripCode, tcExchange, _CheckLedgerBalance);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -633,9 +596,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllMarRiskMonitor(CurrentUserObj).GetDates(tdTransactiondate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -669,9 +630,7 @@ namespace FenraTo.QueryDataProxy
                  try
                  {
                      if (TwoTier)
-                     {
-                         mResult = new BLL.bllMarRiskMonitor(CurrentUserObj).GetMarginMonitorDates(tdStartDate, tdEndDate);
-                     }
+                     { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                      else
                      {
                          var client = ServiceFactory.CreateQuanevoDataClient();

@@ -11,13 +11,7 @@ namespace FenraTo.QueryDataProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-                        // The one-argument overload passes an empty option name to the business
-                        // layer, but calls getMasterDet remotely rather than
-                        // getCommonMasterDetails. The two tiers reach different remote operations
-                        // for this lookup.
-                        mResult = new BLL.bllBeneficiaryHolding(CurrentUserObj).GetMasterDetails(tcSelection, "");
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
                         QuanevoDataService client = ServiceFactory.CreateQuanevoDataClient();
@@ -48,9 +42,7 @@ namespace FenraTo.QueryDataProxy {
 				try
 				{
 					if (this.TwoTier)
-					{
-                        mResult = new BLL.bllBeneficiaryHolding(CurrentUserObj).GetMasterDetails(tcSelection, vOptionName);
-					}
+					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 					else
 					{
                         QuanevoDataService client = ServiceFactory.CreateQuanevoDataClient();

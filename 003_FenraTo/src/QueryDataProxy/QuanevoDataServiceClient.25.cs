@@ -28,12 +28,7 @@ namespace FenraTo.QueryDataProxy
                     // with the current user's object. Otherwise a remote service client is created
                     // for this one call.
                     if (this.TwoTier)
-                    {
-                        // A new business object is built per call, so no state is shared between
-                        // concurrent requests.
-                        BLL.bllTurnoverdetails bllTurnoverdetails = new BLL.bllTurnoverdetails(this.CurrentUserObj);
-                        mResult = bllTurnoverdetails.getTurnovrClient(tnAngleselection, tcOrdercriteria, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, lcFilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A separate client is obtained for each request instead of reusing this
@@ -82,13 +77,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllTurnoverdetails bllTurnoverdetails = new BLL.bllTurnoverdetails(this.CurrentUserObj);
-                        // In two-tier mode the out parameter comes after the inputs, followed by a
-                        // trailing literal 1 that the remote path does not send. Keep these
-                        // positions exactly when editing either call.
-                        mResult = bllTurnoverdetails.getDosClientTurnplusbrok(_Turnover, tcfilename, tncopies, tnFileType, OptionTyp, out p_OutputType, 1);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -125,10 +114,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.BLLActualsettlementReport bllActualsettlementReport = new BLL.BLLActualsettlementReport(this.CurrentUserObj);
-                        mResult = bllActualsettlementReport.getActualsettlementofclfund(dTransactionDate, dMarketDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -163,10 +149,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.BLLActualsettlementReport bllActualsettlementReport = new BLL.BLLActualsettlementReport(this.CurrentUserObj);
-                        mResult = bllActualsettlementReport.SaveUpdateActualsettlementofclFund(mdataParam);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -195,10 +178,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.BLLActualsettlementReport bllActualsettlementReport = new BLL.BLLActualsettlementReport(this.CurrentUserObj);
-                        mResult = bllActualsettlementReport.getDateforFundAndSecurity(dTransactionDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -230,10 +210,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllCashSegmentCumulative bllCashSegmentCumulative = new BLL.bllCashSegmentCumulative(this.CurrentUserObj);
-                        mResult = bllCashSegmentCumulative.getActualprofitloss(_ActualprofitlossParam, OptType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -267,11 +244,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllCashSegmentCumulative bllCashSegmentCumulative = new BLL.bllCashSegmentCumulative(this.CurrentUserObj);
-                        // The business layer takes the out parameter last.
-                        mResult = bllCashSegmentCumulative.getDosActualprofitloss(_ActualprofitlossParam, tcfilename, tncopies, tnFileType, OptType, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -307,10 +280,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllBeneficiaryHolding bllBeneficiaryHolding = new BLL.bllBeneficiaryHolding(this.CurrentUserObj);
-                        mResult = bllBeneficiaryHolding.getStockAgeing(tnEntireexchange, tcExchange, tdHoldingdate, tcBeneficiaryfilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tdMarketdate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -343,10 +313,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllBeneficiaryHolding bllBeneficiaryHolding = new BLL.bllBeneficiaryHolding(this.CurrentUserObj);
-                        mResult = bllBeneficiaryHolding.getStockAgeingDosfile(tnEntireexchange, tcExchange, tdTransactiondate, tcBeneficiaryfilter, tcFileName, tnCopies, p_OutputType, tcBendpcodefilter, RunDate, RunTime, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tdMarketdate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -381,13 +348,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllBusinessIntel bllBusinessIntel = new BLL.bllBusinessIntel(this.CurrentUserObj);
-                        // In two-tier mode this maps to getPledgeDtlsDosfile on bllBusinessIntel.
-                        // The remote operation name differs, but the arguments are the same and in
-                        // the same order.
-                        mResult = bllBusinessIntel.getPledgeDtlsDosfile(tdHoldingupto, tdMarketdate, tcPledgefilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tcFileName, tnCopies, p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -420,10 +381,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllStockRecoBenToDel bllStockRectoBentoDel = new BLL.bllStockRecoBenToDel(this.CurrentUserObj);
-                        mResult = bllStockRectoBentoDel.getStockValuation(tnAngleselection, tdHoldingupto);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -457,11 +415,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllStockRecoBenToDel bllStockRectoBentoDel = new BLL.bllStockRecoBenToDel(this.CurrentUserObj);
-                        // The business layer takes the out parameter last.
-                        mResult = bllStockRectoBentoDel.getDosStockValuation(tnAngleselection, tdHoldingupto, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -497,13 +451,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllCashSegmentCumulative bllCashSegment = new BLL.bllCashSegmentCumulative(this.CurrentUserObj);
-                        // In two-tier mode the bill summary DOS report is produced by
-                        // getCashSegmentDosFile, which has a different name from the remote
-                        // operation.
-                        mResult = bllCashSegment.getCashSegmentDosFile(ClientCode, objCashSegmentFilterCriteria, _listParam, _ClientList, vClientListFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -536,12 +484,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllCashSegmentCumulative bllCumulative = new BLL.bllCashSegmentCumulative(this.CurrentUserObj);
-                        // The two-tier call adds a trailing literal 1 that the remote call below
-                        // does not pass.
-                        mResult = bllCumulative.getBillsummaryInformation(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, MainString, tdStartDate, tdEndDate, OptionType,1);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -575,10 +518,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllNotionalProfitLossDer bllNotionalProfitLossDer = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj);
-                        mResult = bllNotionalProfitLossDer.getDematClientList(_Angleselection, _Ordercriteria, _Mainstring, _Substring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -611,10 +551,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllNotionalProfitLossDer bllNotionalProfitLossDer = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj);
-                        mResult = bllNotionalProfitLossDer.getCompanyList(_Angleselection, _Substring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -647,10 +584,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllNotionalProfitLossDer bllNotionalProfitLossDer = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj);
-                        mResult = bllNotionalProfitLossDer.getScripMaster(tcMainString, tcClientorScrip);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -683,10 +617,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        BLL.bllNotionalProfitLossDer bllNotionalProfitLossDer = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj);
-                        mResult = bllNotionalProfitLossDer.getDematpluspledgeholding(tnAngleselection, tdStartdate, tdEnddate, tcClientfilter, tcStartclientnamefilter, tcEndclientnamefilter, tcStartclientcode, tcEndclientcode, tnPickupLtp, tdMarketdate, tnProductbreakup);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();

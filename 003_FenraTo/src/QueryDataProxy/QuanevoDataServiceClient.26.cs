@@ -24,9 +24,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllNotionalProfitLossDer(CurrentUserObj).getShareIODematDosFile(Clientcodes, objNotionalPrfLossFilterCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -49,9 +47,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllPoolDetails(CurrentUserObj).getPoolDetails(param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -74,9 +70,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllPoolDetails(CurrentUserObj).getPoolDetailsDosfile(param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -99,9 +93,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllCashBankRegi(CurrentUserObj).getCBankSummary(tcCashbankcode,tdStartdate,tdEnddate, tnParticularexchange,tcExchangecode,tnEntirebranch,tcBranchcode,tnProductcode,tnEntireZone,tcZonefilter,tnEntireregion,tcRegionfilter, PreFinancialYear);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -124,9 +116,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllCashBankRegi(CurrentUserObj).getCBankSummaryDos(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tcBranchcode, tnProductcode, p_OutputType, p_XmlFileName,lcDosFileName,tnCopies,tcCashbankName , tncopgReportoutput ,tnEntireexchange, tnEntirebranch,TelnoFen, tnEntFirm,Firmname, tnEntireZone, tcZonefilter, tnEntireregion,tcRegionfilter,tcproductDisp, tcPrOption);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -151,11 +141,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllCashBankRegi(CurrentUserObj).getCashBankSummary(tcCashbankcode.Trim(), tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode,
-                                                                 tnEntirebranch, tcBranchcode, tnProductcode, tcOption, tnEntireZone, tcZonefilter, tnEntireregion,tcRegionfilter,PreFinancialYear,
-                                                                 out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -180,9 +166,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllNormalInterDepository(CurrentUserObj).getNotionalTransfer(tcExchangecode, tcBooktypecode, tnSettlement, tcRcbdlfile, tdTransactiondate, tcBooktype, tcDepository, tcExchangeOperation, out tcFiletoimport, tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tdExecutiondate, tcFiletype);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -205,9 +189,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllNormalInterDepository(CurrentUserObj).getNotionalTransferDosFile(tcDepository, tcAddress, tcDpId, tcFileName, tcExchange, tcBookType, tnSettlement, tcCMBPID, tdExecutionDate, tcOutputFileName, tnNoOfCopies, tnExtraBlankLine, tcAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -231,9 +213,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllNormalInterDepository(CurrentUserObj).ExportNotionalTransfer(tcXmlfile, tdExecutiondate, tnDirectexport, tnTransnet, tnSettlementPocket, tcDepository, tcOperation, tcExchangecode, tnSettlement, tcGroupCode, tcDpCode, tcFiletoimport,out vFileDetail);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -256,9 +236,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllBeneficiaryHolding(CurrentUserObj).getPOAtoNBFCExport(tcCertificatesubject, tcDpcode, tnDirectexport, tcFilepath, tcBentopoolXmlfile, tdExecutiondate, tnEdpmversion, tnSpeedeexport, tnPrefixformat, tcTransferreasoncode, tcTransferreason, tnPhysicaltransfer, tcDepository, tcTransfercriteria, tcInstructiontype, tnFreezerecords);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -281,9 +259,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllBenificiaryToPool(CurrentUserObj).ExportDeliveryPosition(tcXmlfile, tcDpCode, tnSpeedeformat, tnDirectexport, tdExecutiondate, tnNsdledpm, tcDepository, tnTransnet, tdTransDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -306,10 +282,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        bllBenificiaryToPool bllobj = new bllBenificiaryToPool(CurrentUserObj);
-                        _Result = bllobj.getDepositoryForDelPos();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -332,11 +305,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        bllLDClassLibrary bllobj = new bllLDClassLibrary(CurrentUserObj);
-                        _Result = bllobj.CommonRolesDetails(AddRole, EditRole, DeleteRole, ref RoleButtonArrey);
-                        RoleButton = new List<string>(RoleButtonArrey);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -359,9 +328,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllBusinessIntel(CurrentUserObj).GetPledgeDetails(tdHoldingupto, tdMarketdate, tcPledgefilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -384,9 +351,7 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        _Result = new bllEarlyPayIn(CurrentUserObj).ExportEarlyPayin(tcXmlfile, tcDpCode, tnSpeedeformat, tnActualpayin, tnDirectexport, tdExecutiondate, tnNsdledpm, tcDepository, tnTransnet, tdPreviousexecutiondate, tlPrincipaltoearlypayin, tcTransfercriteria, tnPrefixformat, tcTransferreasoncode, tcTransferreason, tnPhysicaltransfer, tnEasiformat, tnDailyscripmaster, tdTransactiondate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();

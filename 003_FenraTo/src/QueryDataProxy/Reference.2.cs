@@ -450,9 +450,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getSettlementDetails(this.tnDatasessionid, this.tnAngleselection, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.OptionName);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getSettlementDetails(this.tnDatasessionid, this.tnAngleselection, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.OptionName);
                     }
@@ -485,9 +483,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getProbableShortage(this.param);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getProbableShortage(this.param);
                     }
@@ -537,9 +533,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortageDelivery(this.tnAngleselection, this.tnDatasessionid, this.tcBackEnd, this.tcMainstring, this.tcSubstring, this.tnOnlymismatch, this.tcShortagecriteria, this.tcExchangecode, this.tcBooktypecode, this.tnStartsettlement, this.tcNodelfilter, this.tcPhysicalfilter, this.tcDematfilter, this.tcSettlementfilter, this.tcExcelFileName, this.tcFirmFilter, this.tcProductfilter, this.tdMarketdate, false);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getShortageDelivery(this.tnAngleselection, this.tnDatasessionid, this.tcBackEnd, this.tcMainstring, this.tcSubstring, this.tnOnlymismatch, this.tcShortagecriteria, this.tcExchangecode, this.tcBooktypecode, this.tnStartsettlement, this.tcNodelfilter, this.tcPhysicalfilter, this.tcDematfilter, this.tcSettlementfilter, this.tcExcelFileName, this.tcFirmFilter, this.tcProductfilter, this.tdMarketdate);
                     }
@@ -572,9 +566,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortDeliveryDosFile(this.objShortageDeliveryEntity);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getShortDeliveryDosFile(this.objShortageDeliveryEntity);
                     }
@@ -607,9 +599,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getProbableShortDosFile(this.objShortageDeliveryEntity);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getProbableShortDosFile(this.objShortageDeliveryEntity);
                     }
@@ -642,10 +632,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        Model.ShortageDeliveryEntity entity = this.objShortageDeliveryEntity;
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortageDeliveryRpt(entity.AngleSelection, 1, "Oracle", " ", " ", 1, entity.TransactionType, entity.ExchangeCode, entity.BookType, entity.Settlement, entity.NodelFilter, entity.PhysicalFilter, entity.DematFilter, entity.SettlementFilter, string.Empty, entity.tcProductfilter, entity.tdMarketdate, entity);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.GetShortageReportName(this.objShortageDeliveryEntity);
                     }
@@ -677,9 +664,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getAllCompanies();
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getAllCompanies();
                     }
@@ -711,9 +696,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBenMaster();
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getBenMaster();
                     }
@@ -776,9 +759,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBeneficiaryGrid(this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.ExcelFileName, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getStockAcrossBeneficiary(this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.ExcelFileName, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
                     }
@@ -845,9 +826,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBeneficiaryPOADosFile(this.ctxtFilename, this.p_OutputType, this.tnCopies, this.telnoFen, this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.o, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getBeneficiaryPOADosFile(this.ctxtFilename, this.p_OutputType, this.tnCopies, this.telnoFen, this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.o, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
                     }
@@ -881,9 +860,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getClientAccFilter(this.tnAngleselection, this.lcFilter);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getClientAccFilter(this.tnAngleselection, this.lcFilter);
                     }
@@ -915,9 +892,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControlDetails();
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.ClientControlDetails();
                     }
@@ -949,9 +924,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControlExchPref();
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.ClientControlExchPref();
                     }
@@ -1015,9 +988,7 @@ namespace FenraTo.QueryDataProxy {
                 completion.mResult = null;
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControl(this.tdStartdate, this.tdEnddate, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnIgnorefirmnumber, this.tnIgnoresubbroker, this.tdSpandate, this.tnApplycredit, this.tnIncludebenbalance, this.tdPoadate, this.tcFirmfilter, this.tnEntireZone, this.tcZoneFilter, this.tnEntireRegion, this.tcRegionfilter, this.tnEntirebranch, this.tcBranchfilter, this.tcFamilyfilter, this.tcSubgroupfilter, this.tcTeamleaderfilter, this.tcIntroducerfilter, this.tcRelmanagerfilter, this.tcDealerfilter, this.tdMarketdate, this.tnUptodate, this.PreFinancialYear, ref completion.p_OutputType, this.tnApprovedscrips, false);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.ClientControl(out completion.p_OutputType, this.tdStartdate, this.tdEnddate, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnIgnorefirmnumber, this.tnIgnoresubbroker, this.tdSpandate, this.tnApplycredit, this.tnIncludebenbalance, this.tdPoadate, this.tcFirmfilter, this.tnEntireZone, this.tcZoneFilter, this.tnEntireRegion, this.tcRegionfilter, this.tnEntirebranch, this.tcBranchfilter, this.tcFamilyfilter, this.tcSubgroupfilter, this.tcTeamleaderfilter, this.tcIntroducerfilter, this.tcRelmanagerfilter, this.tcDealerfilter, this.tdMarketdate, this.tnUptodate, this.PreFinancialYear, this.tnApprovedscrips);
                     }
@@ -1063,9 +1034,7 @@ namespace FenraTo.QueryDataProxy {
                 completion.mResult = null;
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).Clientcontrolbreakup(this.tnAngleselection, this.tcMainstring, this.tcSubstring, this.tcFirmFilter, this.tdPoadate, this.tnProductgroup, this.tcClientcode, this.tcBranchcode, this.tnIgnorecusaaccount, this.tnAboveage, this.tdMarketdate, this.tdSpandate);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.Clientcontrolbreakup(this.tnAngleselection, this.tcMainstring, this.tcSubstring, this.tcFirmFilter, this.tdPoadate, this.tnProductgroup, this.tcClientcode, this.tcBranchcode, this.tnIgnorecusaaccount, this.tnAboveage, this.tdMarketdate, this.tdSpandate);
                     }

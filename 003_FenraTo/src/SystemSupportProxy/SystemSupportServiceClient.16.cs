@@ -9,10 +9,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getGroupDetails(ref RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    } else {
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
 
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getGroupDetails(out RoleButton);
@@ -36,9 +33,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getMenuRoleDetails(tcGroupID);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getMenuRoleDetails(tcGroupID);
@@ -61,9 +56,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).UpdateInsertGroup(GroupMenuRole, lcGroupID, lcGroupName, lcProfile, lcSoftwareType, UserAction);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.UpdateInsertGroup(GroupMenuRole, lcGroupID, lcGroupName, lcProfile, lcSoftwareType, UserAction);
@@ -87,10 +80,7 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 try {
 
-                    if (TwoTier) {
-                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getUserGroupRoleDetails(ref RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    } else {
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
 
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getUserGroupRoleDetails(out RoleButton);
@@ -116,9 +106,7 @@ namespace FenraTo.SystemSupportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).UserDetailsUpdate(lcUserID, lcUserName, lcDepartment, lcPassExpired, lcPassword, lcGroupID, lcLock, lcBranch, lcPSID, lcEmailID, lcLoginStatus, lcUserIDStatus, ldFromDate, ldToDate, lcProfileName, UserAction, lcFirm, lnMobile, lcDormant, ldDormantdate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
@@ -144,9 +132,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getUserAprrovDetails();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getUserAprrovDetails();
@@ -169,9 +155,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).UpdateUserApproval(UserlvlAppro, tcOptionName);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.UpdateUserApproval(UserlvlAppro, tcOptionName);
@@ -194,9 +178,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getGroupApprovDetails();
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getGroupApprovDetails();
@@ -219,9 +201,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).GetSearchClient(tcfirmfilter, tcFiletrcond, tcBranchFilter, tcSubmainstring);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.GetSearchClientforUcc(tcfirmfilter, tcFiletrcond, tcBranchFilter, tcSubmainstring);
@@ -245,9 +225,7 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 try {
 
-                    if (TwoTier) {
-                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).GetFirm();
-                    } else {
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.GetfirmDet();
                     }
@@ -270,9 +248,7 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 try {
          
-                    if (TwoTier) {
-                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).GetBranch();
-                    } else {
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.GetBranch();
                     }
@@ -294,10 +270,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).GetExchange(ref RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    } else {
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
 
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.GetExchforUCC(out RoleButton);
@@ -321,9 +294,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).ExecuteUccResponce(tcFirmnumber, tcExchOperation, tcResponcefile, tlKraucc);
-                    } else {
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.UpdateUccresponce(tcFirmnumber, tcExchOperation, tcResponcefile, tlKraucc);
                     }
@@ -345,9 +316,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).GetUCCClientlist(tcExchcode, tnCompulsoryBank, tnOnlyUnexportedClients, tnIgnoreInActiveclient, tnExportOnlyPan, tnEntireclient, tcStartClient, tcEndclient, tnentirebranch, tcStartBranch, tcOpeningDatecriteria, tlEntiredate, tlModifiedDate, tdStartdate, tdEnddate, tcfirmnumber, tcExchOperation, tlCashsegment, tlKraucc, tnBulkemailmobile, tnCommodityItemsTradingstatus, tnBulkIncome, tnAccountclosure);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getUccClient(tcExchcode, tnCompulsoryBank, tnOnlyUnexportedClients, tnIgnoreInActiveclient, tnExportOnlyPan, tnEntireclient, tcStartClient, tcEndclient, tnentirebranch, tcStartBranch, tcOpeningDatecriteria, tlEntiredate, tlModifiedDate, tdStartdate, tdEnddate, tcfirmnumber, tcExchOperation, tlCashsegment, tlKraucc, tnBulkemailmobile, tnCommodityItemsTradingstatus, tnBulkIncome, tnAccountclosure);
@@ -370,9 +339,7 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 System.Collections.Generic.List<Model.clsZipFile> mResult = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).CreateUCCFile(tcXmlfile, tnSelectiveclient, tnOnlyUnexported, tnOnlyPAN, tnEntireBranch, tcBranchcode, tcStartClient, tcEndClient, tnBatchnumber, tnIgnoreInactivecl, tnCompulsorybank, tnBulkModification, tnClearExportedcl, tncashorderivative, tnonlyModified, tnBankBranch, tdStartdate, tdEnddate, tnBulkEmailmobilemodification, tnUIDUpdation, tnCommodityItemsTradingstatus, tbAPIlink, _mlist, tnBulkIncome, tnAccountclosure, tnBseCustodian);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.Excecuteproc(tcXmlfile, tnSelectiveclient, tnOnlyUnexported, tnOnlyPAN, tnEntireBranch, tcBranchcode, tcStartClient, tcEndClient, tnBatchnumber, tnIgnoreInactivecl, tnCompulsorybank, tnBulkModification, tnClearExportedcl, tncashorderivative, tnonlyModified, tnBankBranch, tdStartdate, tdEnddate, tnBulkEmailmobilemodification, tnUIDUpdation, tnCommodityItemsTradingstatus, tbAPIlink, _mlist, tnBulkIncome, tnAccountclosure, tnBseCustodian);
@@ -396,10 +363,7 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 try {
 
-                    if (TwoTier) {
-                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getProfileDetails(Appru, ref RoleButtonArrey);
-                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
-                    } else {
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
 
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getProfileDetails(out RoleButton, Appru);
@@ -425,9 +389,7 @@ namespace FenraTo.SystemSupportProxy {
                 string mResult = null;
                 try {
 
-                    if (TwoTier) {
-                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).ProfileDetailsUpdate(lcprofileid, lcfaillogattempt, lcpwdlifetime, lcpwdreusetime, lcpwdreusemax, lcpwdlocktime, lcpwdgracetime, lcapproved, lnminpswlength, lcconcurrentsession, UserAction);
-                    }
+                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.ProfileDetailsUpdate(lcprofileid, lcfaillogattempt, lcpwdlifetime, lcpwdreusetime, lcpwdreusemax, lcpwdlocktime, lcpwdgracetime, lcapproved, lnminpswlength, lcconcurrentsession, UserAction);
@@ -452,9 +414,7 @@ namespace FenraTo.SystemSupportProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllPortfolioPosition(this.CurrentUserObj).getExchangeCode();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();

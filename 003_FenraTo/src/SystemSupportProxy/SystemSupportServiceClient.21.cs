@@ -19,9 +19,7 @@ namespace FenraTo.SystemSupportProxy {
                     // user. Otherwise the same call goes through a service client from
                     // ServiceFactory. Both branches must pass identical arguments so the result
                     // does not depend on the deployment mode.
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllImportExchange(this.CurrentUserObj).ImportPoolTransction(tdTransDate, lstExch);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         // Each call gets a client of its own from the factory, so concurrent async
                         // calls do not share one channel.
@@ -68,13 +66,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        // The business call also returns a message through an out parameter. The
-                        // message is not forwarded, so callers see only the zip result in either
-                        // mode.
-                        string cMessage = string.Empty;
-                        mResult = new BLL.bllDelSebiPayout(this.CurrentUserObj).GetSebiMtfdata(tcExchange, tcfilename, tcOperation, out cMessage);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.GetSebiMtfdata(tcExchange, tcfilename, tcOperation);
@@ -109,12 +101,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        // The in-process call and the remote call in the else branch take the same
-                        // list in the same order. Keep them in step when adding or reordering
-                        // parameters.
-                        mResult = new BLL.bllDematDetails(this.CurrentUserObj).Payoutupload(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcPayinpayoutsettlementfilter, tcExCashsettlementfilter, tcSource, tcDematdetails, tcFilename, tcFileDirectory, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdLedgerupto, tdTransactiondate, tdTransactionplus2date, tdBuyindate, tcPayoutallocation, tcNodeliverysettlementfilter, tnNextsalesdeliveryfirst, tnTilldateholding, tdHoldingupto, tnGrossPayin, DeleteDP89, tnSettlementtype, tcIgnorePayinpayoutsettlementfilter, tnDp57enabled, tnMultidp, tcOddlotBooktypecode, tnOddlotSettlement, tnAdjustPledgeqty, tdPledgedate, tcMainFilename);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.Payoutupload(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcPayinpayoutsettlementfilter, tcExCashsettlementfilter, tcSource, tcDematdetails, tcFilename, tcFileDirectory, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdLedgerupto, tdTransactiondate, tdTransactionplus2date, tdBuyindate, tcPayoutallocation, tcNodeliverysettlementfilter, tnNextsalesdeliveryfirst, tnTilldateholding, tdHoldingupto, tnGrossPayin, DeleteDP89, tnSettlementtype, tcIgnorePayinpayoutsettlementfilter, tnDp57enabled, tnMultidp, tcOddlotBooktypecode, tnOddlotSettlement, tnAdjustPledgeqty, tdPledgedate, tcMainFilename);
@@ -149,9 +136,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.ModDematDetails mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllDematDetails(this.CurrentUserObj).getClientmasterdetails(tcExchangecode, tcClientcode, tnProductcode, tcDepository, tdLedgerupto);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.getClientmasterdetails(tcExchangecode, tcClientcode, tnProductcode, tcDepository, tdLedgerupto);
@@ -184,9 +169,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllDematDetails(this.CurrentUserObj).getClientlisttable(tcMainfilter);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.getClientlisttable(tcMainfilter);
@@ -219,9 +202,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllDematDetails(this.CurrentUserObj).SavePayoutupload(tcSource, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdTransactiondate, tcPayoutxmlfile, tnHoldalwaysclear, tdPayoutdate, tcDematdetails, tdDeliveryoutdate, tlDirectupload, tnBlockrecord);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.SavePayoutupload(tcSource, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdTransactiondate, tcPayoutxmlfile, tnHoldalwaysclear, tdPayoutdate, tcDematdetails, tdDeliveryoutdate, tlDirectupload, tnBlockrecord);
@@ -255,10 +236,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        // Arguments must match the remote call below one for one.
-                        mResult = new BLL.bllDematDetails(this.CurrentUserObj).DirectPayoutupload(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcPayinpayoutsettlementfilter, tcExCashsettlementfilter, tcDematdetails, tcFilename, tcFileDirectory, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdLedgerupto, tcNodeliverysettlementfilter, tcExchangeOperation, tdNextSettleDate, tnSettlementtype, tcMainFilename, tdTransactiondate);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.DirectPayoutupload(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcPayinpayoutsettlementfilter, tcExCashsettlementfilter, tcDematdetails, tcFilename, tcFileDirectory, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdLedgerupto, tcNodeliverysettlementfilter, tcExchangeOperation, tdNextSettleDate, tnSettlementtype, tcMainFilename, tdTransactiondate);
@@ -290,9 +268,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllMenuLvlSecurity(this.CurrentUserObj).UpdateTilesThm(_Param);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.UpdateTilesThm(_Param);
@@ -331,12 +307,7 @@ namespace FenraTo.SystemSupportProxy {
                 byte[] vWallpaper = null;
                 byte[] MyLogo = null;
                 try {
-                    if (this.TwoTier == true) {
-                        // Out arguments from the business layer are written straight into the
-                        // captured locals. The same holds for the remote client in the else
-                        // branch.
-                        mResult = new BLL.bllMenuLvlSecurity(this.CurrentUserObj).getBackImgColr(out mBackground, out mForeground, out vWallpaper, out MyLogo);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.getBackImgColr(out mBackground, out mForeground, out vWallpaper, out MyLogo);
@@ -374,9 +345,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllExchangeSpanMargin(this.CurrentUserObj).FrrNowVarmargin(tdIlliquiddate, tcScripmasterfile, tcBsebhavcopycsvfile);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.FrrNowVarmargin(tdIlliquiddate, tcScripmasterfile, tcBsebhavcopycsvfile);
@@ -409,9 +378,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllExchangeSpanMargin(this.CurrentUserObj).SaveFrrNowVarmargin(tdTransct, tcSaveFile);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.SaveFrrNowVarmargin(tdTransct, tcSaveFile);
@@ -443,9 +410,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllMenuLvlSecurity(this.CurrentUserObj).getMenuDetaila(tilemasterForm);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.getMenuDetaila(tilemasterForm);
@@ -476,9 +441,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllMenuLvlSecurity(this.CurrentUserObj).UpdateMenusTiles(tcXmlfile);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.UpdateMenusTiles(tcXmlfile);
@@ -546,9 +509,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllResetSession(this.CurrentUserObj).GetDetail();
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.GetDetail();
@@ -580,9 +541,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllResetSession(this.CurrentUserObj).saveResetSession(tcOperator);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.saveResetSession(tcOperator);
@@ -615,9 +574,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllAutoTransUpload(this.CurrentUserObj).UpdateClientNameWithNetRate(cFileName, cOldClientCode, cNewClientCode, cExchCode, cExchangeOperation, cBooktypeCode, dTransactionDate);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.UpdateClientNameWithNetRate(cFileName, cOldClientCode, cNewClientCode, cExchCode, cExchangeOperation, cBooktypeCode, dTransactionDate);
@@ -649,9 +606,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) {
-                        mResult = new BLL.bllAutoTransUpload(this.CurrentUserObj).AtSystemSupportSetting(settingoptions, FtpPath, Email, SeverMapPath, WCFDuplexService, WCFService, AppDependencies, PortNo);
-                    }
+                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.AtSystemSupportSetting(settingoptions, FtpPath, Email, SeverMapPath, WCFDuplexService, WCFService, AppDependencies, PortNo);

@@ -35,9 +35,7 @@ namespace FenraTo.UtilityServiceProxy {
                 // TwoTier picks the path. When true, the BLL object is built with CurrentUserObj
                 // and runs in this process. When false, a fresh service client from ServiceFactory
                 // makes the call.
-                if (this.TwoTier) {
-                    mResult = new BLL.bllPrePrintedCommonContract(this.CurrentUserObj).SaveContractNSDXSetup(lst, lstExch, lstBranch, isMergeContractSetting);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     // A new client is created for every call and is never closed or disposed here.
@@ -80,9 +78,7 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllPrePrintedCommonContract(this.CurrentUserObj).SaveContractCALTATRASetup(lst, lstExch, lstBranch, isMergeContractSetting);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -114,9 +110,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllPrePrintedCommonContract(this.CurrentUserObj).getBranchCode();
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -148,9 +142,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllPrePrintedBillSetup(this.CurrentUserObj).getBranchCode();
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -178,9 +170,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllPrePrintedBillSetup(this.CurrentUserObj).getBranchCodeCash();
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -212,9 +202,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllPrePrintedBillSetup(this.CurrentUserObj).getBillSetup(tcExchCode, tcBranchCode, OptionType);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -246,9 +234,7 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllPrePrintedBillSetup(this.CurrentUserObj).SaveBillSetup(lst, lstExch, lstBranch, isGlobalSetting);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -276,9 +262,7 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllPrePrintedBillSetup(this.CurrentUserObj).SaveBillSetupCash(lst, lstExch, lstBranch, isGlobalSetting);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -313,12 +297,7 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    // The local BLL takes the list by ref, as its eighth argument, with tcSegment
-                    // last. The remote proxy takes it as an out parameter in first position. The
-                    // argument order differs between the two paths.
-                    mResult = new BLL.bllNSEBooktypetransfer(this.CurrentUserObj).TransferNSEbooktype(tcFilename, tcExch, tcExchOperation, tnCorporateaction, OptionName, tcBooktype, dtTrans, ref lstBSEScripDet, tcSegment);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -353,9 +332,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllNSEBooktypetransfer(this.CurrentUserObj).BseNseScripcreation(tcBSEFilename, tcNSEfilename, OptionName, dtTransDate, tcBseNsecombinefile);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -386,9 +363,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllDeleteDematDetail(this.CurrentUserObj).getLockDetail(tdFrom, tdTo, Optionname);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -421,9 +396,7 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllDeleteDematDetail(this.CurrentUserObj).updateLockUnlock(tcLockUnlockfile, chkDinCrit, dtCBRec, dtCBPay, DtJouEntry);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -456,11 +429,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    // Because p_Error is a parameter, the ref update only affects this method's
-                    // copy. The caller sees the update only through the event args.
-                    mResult = new BLL.bllImportHairCut(this.CurrentUserObj).getMemberShipCode(tcExchange, ref p_Error);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -488,9 +457,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllMilesSoftwareExport(this.CurrentUserObj).getPortfolioProduct();
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -523,12 +490,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile _FileExport = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    // On the local path, _FileExport is passed by ref in the tenth position, after
-                    // tnTerminalExport. On the remote path it is an out parameter in first
-                    // position. Keep both argument orders when changing the signature.
-                    mResult = new BLL.bllMilesSoftwareExport(this.CurrentUserObj).getPortfolioexport(tdStartDate, tdEndDate, tcClientFilter, tcSegment, tnAngleSelection, ShowDataGrid, tnEntireProduct, tcProduct, tnTerminalExport, ref _FileExport, tnOnlynbfc, tnEntirebranch, tcBranchfilter);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -560,9 +522,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllMilesSoftwareExport(this.CurrentUserObj).getClientListTable(_Angleselection, _Ordercriteria, _MainString, _tcFirmFilter, tnOnlynbfc);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -590,9 +550,7 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllMaxPosLmt(this.CurrentUserObj).TransferMaxPosLmt(tcFileName, tcFirm);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -624,9 +582,7 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.BLLOutSourceStatic(this.CurrentUserObj).GetFirm();
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -658,9 +614,7 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                    mResult = new BLL.bllDelSebiPayout(this.CurrentUserObj).InsertSebiPayout(listSeb);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -692,9 +646,7 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) {
-                            mResult = new BLL.bllInterestRate(this.CurrentUserObj).UpdateInterestRate(tcFilename);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();

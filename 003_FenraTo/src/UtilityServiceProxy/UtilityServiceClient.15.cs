@@ -55,9 +55,7 @@ namespace FenraTo.UtilityServiceProxy {
                     // client from ServiceFactory sends the same arguments to the remote service.
                     // Both branches must give the same result type so that handlers do not depend
                     // on the mode.
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).CompanyIssueDetails(lstCompIssueDet, tcExchangeCode, tcMainfilename, lnFilesize);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.CompanyIssueDetails(lstCompIssueDet, tcExchangeCode, tcMainfilename, lnFilesize);
                     }
@@ -107,12 +105,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        // The local business method and the proxy method here start with a
-                        // lower-case letter, unlike the event args class. Callers must use the
-                        // name as written.
-                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).companyIssueSizeforNSE(tcfilename, tcExchangeCode, lcMainfilename, lnFilesize);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.companyIssueSizeforNSE(tcfilename, tcExchangeCode, lcMainfilename, lnFilesize);
                     }
@@ -148,9 +141,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).FOGetExchList();
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.FOGetExchList();
                     }
@@ -188,9 +179,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).GetFOContractMultiplier(tcfilename, tcExchangecode);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetFOContractMultiplier(tcfilename, tcExchangecode);
                     }
@@ -228,9 +217,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).UpdateFirmName(tcoldfirmname, tcnewfirmname);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.UpdateFirmName(tcoldfirmname, tcnewfirmname);
                     }
@@ -272,13 +259,7 @@ namespace FenraTo.UtilityServiceProxy {
                     // reference. The returned sequence and the array are each copied into new
                     // lists, so mResult and RoleButton are lists that are separate from the arrays
                     // the business layer handed back.
-                    if (Client.TwoTier) {
-                        completion.mResult = new System.Collections.Generic.List<string>(new BLL.bllDelSebiPayout(Client.CurrentUserObj).RoleCheck(ref Client.RoleButtonArrey, tcOptionType));
-                        // RoleButton has to be set after RoleCheck returns, because
-                        // RoleButtonArrey is only filled by that call. If RoleCheck throws, this
-                        // line is skipped and RoleButton keeps its earlier value.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         // In remote mode the proxy writes RoleButton directly through its out
                         // parameter, with no separate array step.
@@ -320,9 +301,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).GetClientAnnexure(tcExchange);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetClientAnnexure(tcExchange);
                     }
@@ -357,9 +336,7 @@ namespace FenraTo.UtilityServiceProxy {
                     // This call and SaveRakshakDetails use the bllRakshakAct business class rather
                     // than bllDelSebiPayout. The remote path still goes through the same utility
                     // service.
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllRakshakAct(Client.CurrentUserObj).getFirmDetails();
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.getFirmDetails();
                     }
@@ -394,9 +371,7 @@ namespace FenraTo.UtilityServiceProxy {
                 try {
                     // The list is handed to the business layer or the service as is. An empty or
                     // null list is not checked here.
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllRakshakAct(Client.CurrentUserObj).SaveRakshakDetails(lstRakshak);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.SaveRakshakDetails(lstRakshak);
                     }
@@ -439,9 +414,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllNSEBooktypetransfer(Client.CurrentUserObj).GetObreTroLienDetails(tcFilename, OptionName, dtTrans, tcpledgeedpid, tcpledgeedpcode, lnclearingtype);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetObreTroLienDetails(tcFilename, OptionName, dtTrans, tcpledgeedpid, tcpledgeedpcode, lnclearingtype);
                     }
@@ -485,9 +458,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllNSEBooktypetransfer(Client.CurrentUserObj).GetAutoStrikemodification(tdTransactiondate, tcExistingpositionfile, tcAdjustedpositionfile, tcSymbol, tcExchangecode, tcBooktypecode, tnSettlement, tcParentbroker);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetAutoStrikemodification(tdTransactiondate, tcExistingpositionfile, tcAdjustedpositionfile, tcSymbol, tcExchangecode, tcBooktypecode, tnSettlement, tcParentbroker);
                     }
@@ -539,12 +510,7 @@ namespace FenraTo.UtilityServiceProxy {
                 completion.tcFileName = string.Empty;
                 completion.opdate = default(System.DateTime);
                 try {
-                    if (Client.TwoTier) {
-                        // The local method takes the file name and operation date by ref near the
-                        // end of its parameter list. The proxy takes them as out parameters at the
-                        // front. Both write straight into the completion fields.
-                        completion.mResult = new BLL.bllNSEBooktypetransfer(Client.CurrentUserObj).NseAuctionFileTransfer(tcExchangecode, tcBooktypecode, tnSettlement, tcAuctionfile, tcReportfile, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, tnPenaltyamount, tnCsvfile, tnFtpfileselection, tnSttcharges, ref completion.tcFileName, ref completion.opdate, tnAddDollar, tcFobgfile);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.NseAuctionFileTransfer(out completion.tcFileName, out completion.opdate, tcExchangecode, tcBooktypecode, tnSettlement, tcAuctionfile, tcReportfile, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, tnPenaltyamount, tnCsvfile, tnFtpfileselection, tnSttcharges, tnAddDollar, tcFobgfile);
                     }
@@ -600,11 +566,7 @@ namespace FenraTo.UtilityServiceProxy {
                 completion.tcFileName = string.Empty;
                 completion.opdate = default(System.DateTime);
                 try {
-                    if (Client.TwoTier) {
-                        // Unlike the NSE transfer, the BSE signatures pass the operation date
-                        // before the file name on both the local and the remote path.
-                        completion.mResult = new BLL.bllNSEBooktypetransfer(Client.CurrentUserObj).BseAuctionFileTransfer(tcExchangecode, tcBooktypecode, tnSettlement, tcAuctionfile, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, tnSelfAuction, tnAutobreakup, tnChargeServicetax, tnAspermarkup, tnAddDollar, ref completion.opdate, ref completion.tcFileName);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.BseAuctionFileTransfer(out completion.opdate, out completion.tcFileName, tcExchangecode, tcBooktypecode, tnSettlement, tcAuctionfile, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, tnSelfAuction, tnAutobreakup, tnChargeServicetax, tnAspermarkup, tnAddDollar);
                     }
@@ -647,9 +609,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllImportHairCut(Client.CurrentUserObj).ReversePaymentdet(tcPaymentfile);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.getReversepaymentdet(tcPaymentfile);
                     }
@@ -702,9 +662,7 @@ namespace FenraTo.UtilityServiceProxy {
                     // receipt dates and two sets of four narration lines each. The local method
                     // Exportpaymentreverse and the proxy ExportReversepayment must keep the same
                     // parameter order.
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllImportHairCut(Client.CurrentUserObj).Exportpaymentreverse(tcPaymentfile, tcDebitAc, tcJvseriescode, tcReceiptseriescode, tdTransactiondate, tdJvdate, tcJvnarrationcode, tcJvnarration1, tcJvnarration2, tcJvnarration3, tcJvnarration4, tdRecdate, tcRecNarrationcode, tcRecnarration1, tcRecnarration2, tcRecnarration3, tcRecnarration4);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.ExportReversepayment(tcPaymentfile, tcDebitAc, tcJvseriescode, tcReceiptseriescode, tdTransactiondate, tdJvdate, tcJvnarrationcode, tcJvnarration1, tcJvnarration2, tcJvnarration3, tcJvnarration4, tdRecdate, tcRecNarrationcode, tcRecnarration1, tcRecnarration2, tcRecnarration3, tcRecnarration4);
                     }
@@ -739,9 +697,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllImportHairCut(Client.CurrentUserObj).GetMasterDetails();
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetMasterdet();
                     }
@@ -778,9 +734,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllImportHairCut(Client.CurrentUserObj).UpdateReversalPayReq(tcPaymentreversal);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.Updatereversalpayreq(tcPaymentreversal);
                     }
@@ -817,9 +771,7 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) {
-                        completion.mResult = new BLL.bllFTDealerMasterExport(Client.CurrentUserObj).GetDealerclmapping(mMappingParamSC);
-                    } else {
+                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetDealerclmapping(mMappingParamSC);
                     }

@@ -450,16 +450,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).getbllClientAddMarView(vRecordnumber, AllRecords, out vCount);
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._GetClScriptAddMarginCompleted != null))
@@ -488,16 +479,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).getClientAddMarGrid(ClientCode, FirmDetails);
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._GetClScriptAddMarginGridCompleted != null))
@@ -527,16 +509,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).getbllClientAddMarginSearch(vRecordnumber, tcSubString, ViewState, out vCount);
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._GetClientScriptMarginSearchCompleted != null))
@@ -566,16 +539,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).getbllEquateInstrumentCode();
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._GetEquateInstrumentIDCompleted != null))
@@ -604,16 +568,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).clScAdditionalMarginSave(lcFileUploadName, cUserState);
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._getclScAddiMarginSaveCompleted != null))
@@ -644,16 +599,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).getClientCheck(tcTermcode);
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._getclientTermCodeCompleted != null))
@@ -683,16 +629,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.BLLValtetoScheduler().InsertEquateSpanfiledetails(fileName, ExchangeCode);
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._InsertEquateSpanfiledetailsCompleted != null))
@@ -722,16 +659,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.BLLValtetoScheduler(CurrentUserObj).getScheduledJobLog();
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._getScheduledJobLogCompleted != null))
@@ -761,16 +689,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.BLLValtetoScheduler(CurrentUserObj).InsertJobDetails(fileName, isDelete, naspuniqueid);
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._InsertJobDetailsCompleted != null))
@@ -800,16 +719,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.BLLValtetoScheduler(CurrentUserObj).GetFinishJobDetails(jobFor);
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._GetFinishJobDetailsCompleted != null))
@@ -839,16 +749,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.BLLValtetoScheduler(CurrentUserObj).getOnlineOfflineData();
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._getOnlineOfflineDataCompleted != null))
@@ -878,16 +779,7 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                {
-                    try
-                    {
-                        toGridValNew = new BLL.BLLValtetoScheduler(CurrentUserObj).getjobs(jobFor);
-                    }
-                    catch (Exception _ex)
-                    {
-                        _Exception = _ex;
-                    }
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._getjobsCompleted != null))
