@@ -12,9 +12,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosBankrecoSummary(tdRecouptodate, tnRecomade, tnFileType, tncopies, tcFirmname, tcfilename, ref _OutputType, tnDaytodaypledge, tcCommodityfirmnumber, PreFinancialYear, tnMg13varfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosBankrecoSummary(out _OutputType, tdRecouptodate, tnRecomade, tnFileType, tncopies, tcFirmname, tcfilename, tnDaytodaypledge, tcCommodityfirmnumber, PreFinancialYear, tnMg13varfile);
@@ -42,9 +40,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosCashbankcheckermaker(tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnFileType, tncopies, tcfilename, tcVoucherTyp, PreFinancialYear, ref _OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosCashbankcheckermaker(out _OutputType, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnFileType, tncopies, tcfilename, tcVoucherTyp, PreFinancialYear);
@@ -72,9 +68,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getCashBankLOGReport(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref _OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getCashBankLOGReport(out _OutputType, tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear);
@@ -102,9 +96,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosCBankStatement(tcCashbankcode, tdStartdate, tdEnddate, tnOpeningbalance, tcBankName, OptionTyp, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref _OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosCBankStatement(out _OutputType, tcCashbankcode, tdStartdate, tdEnddate, tnOpeningbalance, tcBankName, OptionTyp, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear);
@@ -132,9 +124,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosReportJournalvoucher(tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref _OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosReportJournalvoucher(out _OutputType, tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear);
@@ -162,9 +152,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.GetDosISINMaster(tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname, ref _OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.GetDosISINMaster(out _OutputType, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname);
@@ -192,9 +180,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDerivativeDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen, lcMainString, tnFileType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDerivativeDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen, lcMainString, tnFileType);
@@ -251,9 +237,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.GetSpanMarginReportName(ClientCode, objClientSpanMarginCriteria, tlBrowseData);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.GetSpanMarginReportName(ClientCode, objClientSpanMarginCriteria, tlBrowseData);
@@ -281,9 +265,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.ExportSpanMarginRpt(objClientSpanMarginCriteria, tlBrowseData);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.ExportSpanMarginRpt(objClientSpanMarginCriteria, tlBrowseData);
@@ -311,9 +293,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosSaudaregister(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, tnZeroBrokerage, ref _OutputType, tnOnlyError);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosSaudaregister(out _OutputType, tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, tnZeroBrokerage, tnOnlyError);
@@ -341,9 +321,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosReportSettelmentMaster(tcExchange, tcBooktype, tnFileType, tncopies, tcfilename, ref _OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosReportSettelmentMaster(out _OutputType, tcExchange, tcBooktype, tnFileType, tncopies, tcfilename);
@@ -371,9 +349,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDuplicateID(tnAngleselection, lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDuplicateID(tnAngleselection, lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, p_OutputType);
@@ -401,9 +377,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getStockLimitViolation(tcfirmnumber, tdPOAdate, tnIgnorefirm, tcNBFCfirmnumber, tnAscendingorder, tcOrderwise);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getStockLimitViolation(tcfirmnumber, tdPOAdate, tnIgnorefirm, tcNBFCfirmnumber, tnAscendingorder, tcOrderwise);
@@ -431,9 +405,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.DownloadPDF(DocUrl, Offset, BufferSize);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.DownloadPDF(DocUrl, Offset, BufferSize);
@@ -461,9 +433,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getBulkdealdetails(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getBulkdealdetails(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring);
@@ -491,9 +461,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosBulkDealsReport(FileName, TransactionDate, tcAction, tnNoOfCopies, Settlement, RunDate, RunTime, BulkTrades, cOutputFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosBulkDealsReport(FileName, TransactionDate, tcAction, tnNoOfCopies, Settlement, RunDate, RunTime, BulkTrades, cOutputFileName);

@@ -26,13 +26,7 @@ namespace FenraTo.ReportDataProxy {
                         // process with the current user. Otherwise a new remote client is created
                         // from the factory for this one call.
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            // This method and BillSummaryAsync both end up in BillSummary with the
-                            // same arguments. The only difference is which completion event is
-                            // raised, so callers choose the overload by the event they listen to.
-                            mResult = proxy.BillSummary(tcBackend, tnDatasessionid, tcDbfalias, tnIncludejv, tnAngleselection, tcBillsumfilter, tcLedgersumfilter, tdLedgerdate, tnClearbalance, tdTransactiondate);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -77,10 +71,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.BillSummary(tcBackend, tnDatasessionid, tcDbfalias, tnIncludejv, tnAngleselection, tcBillsumfilter, tcLedgersumfilter, tdLedgerdate, tnClearbalance, tdTransactiondate);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -146,10 +137,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.GetConfirmReportName(objNotionalProfitLoss);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -177,10 +165,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.GetNotionalReportName(objNotionalProfitLoss);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -212,10 +197,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.GetNotionalEmailSend(objNotionalProfitLoss);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -247,10 +229,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.GetTxnClientEmailSend(objNotionalProfitLoss);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -281,10 +260,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.ExportNotionalProfitLossRpt(objNotionalProfitLoss);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -312,10 +288,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.GetTxnReportName(objNotionalProfitLoss);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -347,10 +320,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.ExporttransactionRpt(objNotionalProfitLoss);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -378,10 +348,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.GetBrokTallyReportName(objBrokTallyCriteria);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -413,10 +380,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.getFinStatmntDatFiles(objFinanceFilterCriteria, objFinanceGridCriteria, tcFileLocation);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -450,13 +414,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            // The in-process service takes ClientDet by ref, so the null passed in
-                            // here is visible to it. The remote client in the other branch takes
-                            // it as out.
-                            mResult = proxy.GetFinancialReportName(objFinanceFilterCriteria, objFinanceGridCriteria, IsLedgerTableUsed, ref ClientDet);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -493,10 +451,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.GetFinancialReportNameOrg(objFinanceFilterCriteria, objFinanceGridCriteria);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -526,10 +481,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.ExportFinancialReport(objFinanceFilterCriteria, objFinanceGridCriteria);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -591,13 +543,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            // The in-process service takes extra trailing parameters that the
-                            // remote operation lacks. They are filled with fixed values here, so
-                            // callers of this method cannot set them.
-                            mResult = proxy.getBritevanFinancialstatementPDF(tcClientcode, tdStartdate, tdEnddate, p_UserName, p_Password, p_DataString, p_FirmNumber, p_FinancialYear, "", "", 0, "", "");
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -629,10 +575,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.getBritevanGlobalCashfostatementPDF(tcClientcode, tdStartdate, tdEnddate, p_UserName, p_Password, p_DataString, p_FirmNumber, p_FinancialYear);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -664,10 +607,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.getBritevanContractFilePDF(tcClientcode, tdStartdate, tdEnddate, p_UserName, p_Password, p_DataString, p_FirmNumber, p_FinancialYear, tnCommodityMergedContract);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -698,10 +638,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        {
-                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                            mResult = proxy.GetProbableShortageReport(objShortageDeliveryEntity);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();

@@ -10,13 +10,7 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             System.String retVal = null;
             try {
-                if (this.TwoTier) {
-                    // In-process mode builds a new service object for every request and hands it
-                    // the current user. The remote branch instead gets a new client from the
-                    // factory each time. Both branches must stay in step: the same inputs, and a
-                    // result of the same type.
-                    retVal = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetShortageReportName(objShortageDeliveryEntity);
-                }
+                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else {
                     client = ServiceFactory.CreateMyReportsClient();
                     retVal = client.GetShortageReportName(objShortageDeliveryEntity);
@@ -57,12 +51,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    // Here the inputs come first and the out parameters last. In the remote call
-                    // the five out parameters come before the inputs. When a parameter is added,
-                    // keep each call matched to its own signature.
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).RefreshBenChgParam(vBenCharParam,  cOptionName,LDDalvezoBranch,out tcOutputfile,out SaveFile,out jvSaveFileMsg,out dpSaveFileMsg,out CsvFileName);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -92,9 +81,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).BenChgCSV(CsvFileName, OptionName);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -119,11 +106,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    // ListCode is handed over as it stands. Anything the in-process service does
-                    // to the list is visible to the caller's copy.
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetBenificiaryClientPDF(tdStartdate,tdEnddate, telnoFen, filename, clientWise, Address1, address2, cBothSide, bBenToPool, bOffMkt,bIntSettle,tdEntryDate,ListCode,RangeType);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -147,9 +130,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetSpaninterestcalculationPDF(firm, tdStartdate, tdEnddate, tnCreditInterest, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tnChargeabove, telnoFen, filename, clientWise, Address1, address2);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -173,9 +154,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetPayoutInstruction(tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -203,11 +182,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    // vuserState is sent to the service as ordinary request data. userState is
-                    // never sent and only comes back on the completion event.
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getPayoutInstructionDosFile(_listFileName, Depositor, DPID, ExecutionDate, cOutputFileName, tnNoOfCopies, tcAction,vuserState,ExtraBlankLine,DpName);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -232,9 +207,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetActualDematData(  tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -260,9 +233,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getActualDematDataDosFile(_listFileName, Depositor, DPID, CMCLIENTID, MarketType, ExecutionDate, ForLast, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, ExtraBlankLine);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -287,9 +258,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetInterSettlementTransfer(tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -315,9 +284,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getInterSettlementDosFile(Depositor, DPID, FileName, ExecutionDate, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -342,9 +309,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getAMLDosFile( cOutputFileName, tnNoOfCopies,tcCompnayName, tcAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -369,9 +334,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getChequeDosFile(cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -395,9 +358,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getCTCLDosFile(cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -421,9 +382,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getMVMDosFile(cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -448,9 +407,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getHolidayDosFile(cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, OptionName);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -474,9 +431,7 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                {
-                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getInvestorDosFile(cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                }
+                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();

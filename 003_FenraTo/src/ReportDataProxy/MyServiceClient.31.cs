@@ -32,14 +32,7 @@ namespace FenraTo.ReportDataProxy
                     // process. Otherwise the request goes through a WCF proxy. Both branches must
                     // fill the same locals so the event below does not depend on which path ran.
                     if (TwoTier)
-                    {
-                        // The in-process service takes the output type as a trailing ref
-                        // parameter, while the proxy takes it as a leading out parameter. Keep the
-                        // argument order in each branch matched to its own signature when adding
-                        // parameters.
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
-                            .GetDosCommodityTurnOver(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         // A fresh proxy is created per request rather than reusing this instance.
@@ -89,10 +82,7 @@ namespace FenraTo.ReportDataProxy
                     // comes last in the in-process call and the out parameter comes first in the
                     // proxy call.
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
-                            .GetDosCommoditySpecific(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -130,12 +120,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The in-process call takes tcXMLFileName as a trailing ref parameter. The
-                        // proxy call below takes it as a leading out parameter, with the other
-                        // arguments in the same order.
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getSchedule(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, ref tcXMLFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -171,9 +156,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getBalanceSheet(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, PreFinancialYear, ref tcXMLFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -207,9 +190,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getProfitloss(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, PreFinancialYear, ref tcXMLFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -244,13 +225,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // The argument order differs from getProfitloss: tcOptionType sits between
-                        // tnDatasessionid and tcMainstring. Check positions carefully, because
-                        // most neighbouring parameters are strings and a swap would still compile.
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
-                            .getDosProfitloss(tnAngleselection, tnDatasessionid, tcOptionType, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, tcfilename, tncopies, tnFileType, PreFinancialYear, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -287,12 +262,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // Both outputs are trailing ref parameters in the in-process call. In the
-                        // proxy call they are leading out parameters, in the same relative order:
-                        // file name, then zip.
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getUpFrontMargin(tnAngleSelection, tdStartdate, tdEnddate, tnStockTimes, tcExchangeFilter, tcClientFilter, tcStartClientCode, tcEndClientCode, tcStartClientName, tcEndClientName, ref tcXMLFileName, ref _loclsZipFile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -328,9 +298,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getCourierRegister(tnAngleSelection, tdStartdate, tdEnddate, tnEntireClient, tcClientFilter, tnEntireBranch, tcBranchFilter, tnEntireRegion, tcRegionFilter, tnEntireZone, tcZoneFilter, ref tcXMLFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -364,10 +332,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
-                            .getDosCourierRegister(tnAngleSelection, tdStartdate, tdEnddate, tnEntireClient, tcClientFilter, tnEntireBranch, tcBranchFilter, tnEntireRegion, tcRegionFilter, tnEntireZone, tcZoneFilter, tcfilename, tncopies, tnFileType, tcOptionType, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -401,10 +366,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
-                            .getDosUpFrontMargin(tnAngleSelection, tdStartdate, tdEnddate, tnStockTimes, tcExchangeFilter, tcClientFilter, tcStartClientCode, tcEndClientCode, tcStartClientName, tcEndClientName, tcfilename, tncopies, tnFileType, tcOptionType, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -438,9 +400,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getVoucherdetails(tnAngleselection, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tnEntirevoucher, tcStartvoucherno, tcEndvoucherno, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndClientName, PreFinancialYear, ref tcXMLFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -474,9 +434,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getHighLowChequeDtls(tcCashbankcode, tdStartdate, tdEnddate, tnAngleselection, tcMainString, tcSubString, tnEntireVouchernos, tcStartVouchernumber, tcEndvouchernumber, ref tcXMLFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -511,12 +469,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        // tlPageSkip and tnPageLenth are passed in the same position in both
-                        // branches, between tnFileType and PreFinancialYear.
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
-                            .getDosJournalVoucherDetails(tnAngleselection, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tnEntirevoucher, tcStartvoucherno, tcEndvoucherno, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndClientName, tcfilename, tncopies, tnFileType, tlPageSkip, tnPageLenth, PreFinancialYear, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();

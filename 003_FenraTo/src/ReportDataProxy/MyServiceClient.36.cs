@@ -29,9 +29,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).ExportClientBillRpt(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, BillFilterString, SortingBy, EntireClients, objBillFilterCriteria, tnEntireDates, tdStartDate, tdEndDate, ref lstSebiRegNo, ref listSummaryInfo, tnIgnoreConfirm, OptionType, ref CashBill, ref DerivateBill, objClientBillFilterCriteria, tnProductcode, string.Empty, 1);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -63,9 +61,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetClientBillDatFiles(tnAngleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tcFileLocation, transdt);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -97,9 +93,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetClientBillDatDownload(tnAngleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tcFileLocation, transdt);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -133,9 +127,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getClientBillExportList(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnDatasessionid, tcClientcode, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, ref tcXMLFileName, tnEntireDates, tdStartDate, tdEndDate, ref DownloadLoc, tnIgnoreConfirm, objClientBillFilterCriteria, OptionType, tnProductcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -172,9 +164,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetClientBillEntireBillRpt(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, tnEntireDates, tdStartDate, tdEndDate, ref listSebiRegno, ref listSummaryInfo, tnIgnoreConfirm, ref XmlFilename, OptionType, ref CashBill, ref DerivateBill, tnProductcode, 1);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -207,9 +197,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetClientBillDosReport(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, tnEntireDates, tdStartDate, tdEndDate, ref lstSebiRegino, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, gcSetupDate, gcSetupTime, tnProductcode, tnPageSkipPerClient);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -242,9 +230,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosCTCLTerminal(tcfilename, tncopies, tnFileType, tcFirmname, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -277,9 +263,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosInstMast(tcfilename, tncopies, tnFileType, tcFirmname, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -311,9 +295,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getBranchwiseExpense(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcFirmfilter, tcoptnname, PreFinancialYear);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -346,9 +328,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosSlipMaster(ccboDepository, ccboDepositoryBooktype, tcfilename, tncopies, tnFileType, nchkentDepo, nchkentSliptype, tcFirmname, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -381,9 +361,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getEmailFaxAutomateGrid(tcMainstring, DosReport, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -416,9 +394,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosBankreco(tcBankcode, tcBankName, tdOpendate, tnRecomade, tcfilename, tncopies, tnFileType, tcFirmname, gcSetupDate, gcSetupTime, PreFinancialYear, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();

@@ -16,10 +16,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.WinRepUserLogin(ChkDate, DtFrom, DtTo, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -59,10 +56,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.billplusfinance(dtStartDate, dtEndDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -98,10 +92,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getBillFinancialFile(cOutputFileName, DateTime, tnNoOfCopies, Telnofen, tcAction, SummaryReport, FileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -148,10 +139,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.StampCharges(tnEntireExchange, tcExchange, tcStateselection, StartDate, EndDate, OptionName, tnBondstampcharges, tnIncludeauction, out tcRepFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -195,13 +183,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        // Here the out arguments sit in the middle and at the end of the list, and
-                        // the remote proxy keeps the same positions. Inserting a parameter must
-                        // keep loOutputfile after tdJournaldate and loGCSTdet last on both paths.
-                        mResult = ss.statestampchargesjv(tdStartdate, tdEnddate, tnDatasessionid, tcSeriescode, tcSeriestag, tnEntireexchange, tcExchcode, tcExchangeoperation, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tdJournaldate, out loOutputfile, tnAngleselection, tnBondstampcharges, tnIncludeauction, OptionName, lnEntireZone, lcZone, lnEntireBranch, lcBranch, lnEntireRegion, lcRegion, tnFinancePosting, out loGCSTdet);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -265,10 +247,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getCashSegmentFile(cOutputFileName, DateTime, tnNoOfCopies, Telnofen, tcAction, FileName, StartDate, EndDate, OptionName, COState);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -312,10 +291,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getExciseTaxPayable(tnAngleSelection, ldStartDate, ldEndDate, lnEntireExchange, lcExchange, lcMainstring, lcSubstring, lnEntireZone, lcZone, lnEntireBranch, lcBranch, lnEntireRegion, lcRegion);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -362,10 +338,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getExciseFile(cOutputFileName, DateTime, tnNoOfCopies, Telnofen, tcAction, FileName, StartDate, EndDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -411,10 +384,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss=new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getGSTTaxPayable(tnAngleSelection, ldStartDate, ldEndDate, lnEntireExchange, lcExchange, lcMainstring, lcSubstring, lnEntireZone, lcZone, lnEntireBranch, lcBranch, lnEntireRegion, lcRegion, tnFinancePosting, CsvFileName, out lcClientDtlXML, out lcJvIncomeXML, out lcB2cXml);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss=ServiceFactory.CreateMyReportsClient();
@@ -475,12 +445,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss=new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        // In-process, the out parameter is the third argument. The remote proxy
-                        // takes it first.
-                        mResult = ss.getGSTTaxExport(tnAngleSelection, tcXMLFileName, out lcOutFileName, tcJvXmlfile, tcB2cxmlfile);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss=ServiceFactory.CreateMyReportsClient();
@@ -522,10 +487,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getPercOfExchTurn(ldStartDate, ldEndDate, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -562,10 +524,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getDOSPercOfExch(tcOutputFileName, noOfCopies, tcAction, lcFileName, ldStartDate, ldEndDate, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -607,10 +566,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getDOSLienFund(tcOutputFileName, noOfCopies, tcAction, FileName, lnEntireDate, ldStartDate, ldEndDate, tcOrderBy, OptionName, MissingPAN, tnAcrosssegment);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -655,10 +611,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getLienFundTr(lnEntireDate, ldStartDate, ldEndDate, tcOrderBy, OptionName, MissingPAN, tnAcrosssegment);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -698,10 +651,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getBankDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, lcSubString);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -741,13 +691,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        // The in-process method takes one more trailing string argument than the
-                        // remote operation. It is passed as a literal here, so callers of this
-                        // wrapper cannot set it.
-                        mResult = ss.getBeneficiaryholding(tnEntireexchange, tcExchange, tdTransactiondate, tcBeneficiaryfilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tdMarketdate,"");
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -793,10 +737,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
-                        mResult = ss.getBeneficiaryPledge(tdHoldingupto, tdMarketdate, tcPledgefilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();

@@ -23,9 +23,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avwi.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwi.CurrentUserObj).getDailyTransactionDos(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, ref state.p_OutputType, DtStartDate, DtEndDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -78,9 +76,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avwm.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwm.CurrentUserObj).getDosMargin(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, ref state.p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -129,9 +125,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avwq.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwq.CurrentUserObj).GetChequeDishonourDet(ldStartDate, ldEndDate, tcClientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -234,9 +228,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avwy.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwy.CurrentUserObj).GetVarMarginDetails(ldStartDate, ldEndDate, tcClientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -309,9 +301,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxc.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxc.CurrentUserObj).getClientPledgeReport(tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcOutput, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, ref state.tcExportfile, ref state.tczipfile, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -388,9 +378,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxg.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxg.CurrentUserObj).getClientPledgeDosFile(tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tnNoofCopies, tcOutput, tcOutputFile, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, ref state.tcExportfile, ref state.tczipfile, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -447,9 +435,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxk.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxk.CurrentUserObj).getDospoatomarketinstruction(tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename, ref state.p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -506,9 +492,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxo.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxo.CurrentUserObj).getDospoatobeninstruction(tcdwFilename, tdPoadate, tcDpid, tcDepository, tdExecutiondate, tcBendpcode, tnFileType, tncopies, tcfilename, tnExtraLine, ref state.p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -556,9 +540,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxs.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxs.CurrentUserObj).SMSDetailsReport(vmodSMSDetailReportparam, ref state.p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -605,9 +587,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxw.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxw.CurrentUserObj).getclientbrokslabdtl(mClientBrokerageParam);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -653,9 +633,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avya.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avya.CurrentUserObj).GetDelSharesDematName(objDelSharesDematCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -701,9 +679,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avye.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avye.CurrentUserObj).ExportDelSharesRpt(objDelSharesDematCriteria);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -754,9 +730,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avyi.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avyi.CurrentUserObj).getDosClientTurnplusbrok(_Turnover, tcfilename, tncopies, tnFileType, OptionTyp, ref state.p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -828,9 +802,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avym.TwoTier)
-                    {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avym.CurrentUserObj).getdosbrokdatecompare(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter, tnFileType, tncopies, tcfilename, OrderBy, ref state.p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();

@@ -23,9 +23,7 @@ namespace FenraTo.ReportDataProxy {
                     // the current user object. Otherwise the call goes through a WCF client built
                     // by the factory. Both paths must get the same arguments in the same order so
                     // that results match.
-                    if (awbg.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awbg.CurrentUserObj).UnPledgeInstruction(tnEntireserial, tnStartserialno, tnEndserialno, tdExecutiondate);
-                    }
+                    if (awbg.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         // A new client is created for every request and is never closed or reused
                         // here, so each call stands alone and no channel state is shared between
@@ -110,9 +108,7 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awbk.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awbk.CurrentUserObj).getUnPledgeeInstructionDosFile(Depositor, DPID, FileName, ExecutionDate, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                    }
+                    if (awbk.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getUnPledgeeInstructionDosFile(Depositor, DPID, FileName, ExecutionDate, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
@@ -160,9 +156,7 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awbo.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awbo.CurrentUserObj).getPoolDetailsRpt(param);
-                    }
+                    if (awbo.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getPoolDetailsRpt(param);
@@ -225,9 +219,7 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awbs.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awbs.CurrentUserObj).getDormantDosFile(TransactionDate, NoOfDays, FileName, cOutputFileName, RunDate, RunTime, tnNoOfCopies, tcCompnayName, tcAction);
-                    }
+                    if (awbs.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getDormantDosFile(TransactionDate, NoOfDays, FileName, cOutputFileName, RunDate, RunTime, tnNoOfCopies, tcCompnayName, tcAction);
@@ -284,12 +276,7 @@ namespace FenraTo.ReportDataProxy {
                 // call throws before the out or ref argument is assigned.
                 completion.tcDormantAccfile = string.Empty;
                 try {
-                    if (awbw.TwoTier) {
-                        // The in-process method returns the file name through a ref parameter, and
-                        // the WCF proxy returns it through an out parameter. The field is passed
-                        // to whichever path runs.
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awbw.CurrentUserObj).getDormantaccountdetails(ldTranDate, tnTotaldays, tnIncludepreviousyear, OptionType, ref completion.tcDormantAccfile);
-                    }
+                    if (awbw.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getDormantaccountdetails(ldTranDate, tnTotaldays, tnIncludepreviousyear, OptionType, out completion.tcDormantAccfile);
@@ -359,9 +346,7 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awca.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awca.CurrentUserObj).getBillsummaryInformation(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, MainString, tdStartDate, tdEndDate, OptionType);
-                    }
+                    if (awca.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getBillsummaryInformation(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, MainString, tdStartDate, tdEndDate, OptionType);
@@ -427,12 +412,7 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awce.TwoTier) {
-                        // The in-process call passes an extra trailing argument of 1, but the
-                        // remote call below has no such argument. Any change to that value affects
-                        // only the TwoTier path.
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awce.CurrentUserObj).getBillsummaryInformationMail(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, MainString, tdStartDate, tdEndDate, OptionType, 1);
-                    }
+                    if (awce.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getBillsummaryInformationMail(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, MainString, tdStartDate, tdEndDate, OptionType);
@@ -480,9 +460,7 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awci.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awci.CurrentUserObj).GetShareIOReportName(objNotionalProfitLoss);
-                    }
+                    if (awci.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetShareIOReportName(objNotionalProfitLoss);
@@ -529,9 +507,7 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awcm.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awcm.CurrentUserObj).ExportShareIOReportName(objNotionalProfitLoss);
-                    }
+                    if (awcm.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.ExportShareIOReportName(objNotionalProfitLoss);
@@ -592,9 +568,7 @@ namespace FenraTo.ReportDataProxy {
                 // Starts as an empty string so the output type is defined when the call fails.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (awcq.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awcq.CurrentUserObj).getRptStockValuation(tnAngleselection, tdHoldingupto, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, ref completion.p_OutputType);
-                    }
+                    if (awcq.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         // In the WCF proxy signature the out parameter comes first, while the
@@ -671,9 +645,7 @@ namespace FenraTo.ReportDataProxy {
                 // Starts as an empty string so the output type is defined when the call fails.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (awcu.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awcu.CurrentUserObj).DosBusinessVolume(tnEntireexchange, tnEntireProduct, tcProductCode, tcProdDesc, tcExchangecode, tnEntrireDate, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, ref completion.p_OutputType);
-                    }
+                    if (awcu.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         // The out parameter is the first argument on the proxy but the last ref
@@ -736,9 +708,7 @@ namespace FenraTo.ReportDataProxy {
                 // Starts as an empty string so the output type is defined when the call fails.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (awcy.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awcy.CurrentUserObj).getDosInitialmargin(tcInitialMarginParam, tcfilename, tncopies, tnFileType, OptionTyp, ref completion.p_OutputType);
-                    }
+                    if (awcy.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         // The proxy takes the output type first as an out argument, and the
@@ -791,9 +761,7 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awdc.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awdc.CurrentUserObj).GetMarginStatDatFiles(tcInitialMarginParam, tcFileLocation, trasdt);
-                    }
+                    if (awdc.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetMarginStatDatFiles(tcInitialMarginParam, tcFileLocation, trasdt);
@@ -853,9 +821,7 @@ namespace FenraTo.ReportDataProxy {
                 // Starts as an empty string so the output type is defined when the call fails.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (awdg.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awdg.CurrentUserObj).getDosInternetTradingvolume(tnEntiredates, tdStartdate, tdEnddate, tcExchangefilter, tnFileType, tncopies, tcfilename, tnStrikepriceplusprem, ref completion.p_OutputType);
-                    }
+                    if (awdg.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         // The proxy takes the output type first as an out argument, and the
@@ -954,9 +920,7 @@ namespace FenraTo.ReportDataProxy {
                 // Starts as an empty string so the output type is defined when the call fails.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (awdk.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awdk.CurrentUserObj).getCashBankSummarySC(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcOption, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntireexchange, TelnoFen, tcCashbankName, tnEntFirm, Firmname, p_XmlFileName, tnCopies, tcproductDisp, tncopgReportoutpu, PreFinancialYear, ref completion.p_OutputType);
-                    }
+                    if (awdk.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         // The 23 request arguments follow the out parameter and must keep the same
@@ -1012,9 +976,7 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awdo.TwoTier) {
-                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awdo.CurrentUserObj).GetMonthlyTradingVolume(lnEntiredate, ldStartdate, ldEnddate, tcExchangefilter);
-                    }
+                    if (awdo.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetMonthlyTradingVolume(lnEntiredate, ldStartdate, ldEnddate, tcExchangefilter);

@@ -49,9 +49,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getExportdemat(tcDatacriteria, tdStartdate, tdEnddate, tnIncludebeneficiary, tnEntireexchange, tcExchangecode, tnConfirmationStment, tnFileType, tncopies, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, ref completion.OutputType, tnEconfirmFlag);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -106,9 +104,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetEarlyDpDetails();
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -176,9 +172,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetEarlypayIn(tnLastserialno, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcCashsettlementfilter, tcExcashsettlementfilter, tcOperation, tnReinitialize, tnClubisin, tcOrderby, tcDematsettlementfilter, tlPrincipaltoearlypayin, tdTransactiondate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -237,9 +231,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getEarlypayinDosFile(DpName, tcAction, Address, DpId, MarketType, Vallan, Executiondate, SerialNo, tnNoOfCopies, lnExtraBlankLine, tcFilenName, lstEarlypayin, tnActualDeliveries, ref completion.lstNotional);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -307,9 +299,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GenerateCliPwd(tnEntireclient, tcStartclient, tcEndclient, tnTimeselection, tdStartDate, tdEndDate, tnResetPwd, tnCliCodeasPwd, tcCliCodeSelection, tnPwdLength, tnLowercaseChar, tnNumericChar, tnUppercaseChar, tnSpecialChar, tcClientcodefilter, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -361,9 +351,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetgeneratePwdDosFile(FileName, tcOutputFileName, tnNoOfCopies, tcOutput, tcCompnayName, RunDate, RunTime, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -423,11 +411,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        // txtmsg sits between tcClientcodefilter and OptionName, both strings, so
-                        // misplacing it would still compile.
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).SendPDFforPWD(tnEntireclient, tcStartclient, tcEndclient, tnTimeselection, tdStartDate, tdEndDate, tnResetPwd, tnCliCodeasPwd, tcCliCodeSelection, tnPwdLength, tnLowercaseChar, tnNumericChar, tnUppercaseChar, tnSpecialChar, tcClientcodefilter, txtmsg, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -486,9 +470,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getPasswordDetails(tnEntireclient, tcStartclient, tcEndclient, tnTimeselection, tdStartDate, tdEndDate, tnResetPwd, tnCliCodeasPwd, tcCliCodeSelection, tnPwdLength, tnLowercaseChar, tnNumericChar, tnUppercaseChar, tnSpecialChar, tcClientcodefilter, OptionName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -545,9 +527,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetCollStatmentRpt(tnAngleselection, tcClientfilter, tcStartclientname, tcEndclientname, tdStartTransactiondate, tdEndTransactiondate, tcStatus, tcExchangecode, tcStartclientcode, tcEndclientcode);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -603,9 +583,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getITTurnoverSumm(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, tcOptionType, tcReportOutput, ref completion.tcOutput);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -673,12 +651,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        // Three ref outputs trail the in-process call in the order tcXMLFileName,
-                        // tcXMLClientFileName, tcDigFileName. The remote call takes the same three
-                        // as leading outs in the same order.
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getInvoicenumber(tnAngleselection, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tnStartinvoicenumber, tnEndinvoicenumber, tnParticularbranch, tcBranchfilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcServicestate, tcDigProvider, tcFilePath, lDebitNote, ref completion.tcXMLFileName, ref completion.tcXMLClientFileName, ref completion.tcDigFileName);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -733,11 +706,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        // The in-process and remote calls take the same single argument, so this
-                        // path has no ordering risk.
-                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetSpanLatepayPDF(_param);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -788,11 +757,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    {
-                        // Here the in-process service is constructed without the current user
-                        // object, unlike the other calls.
-                        completion.Result = new SolvoRa.Report.ReportService.MyService().getPoaToNbfcBenDosFile(tcDpId, tcDepository, tcAction, tdExecutiondate, tcSerialNo, tnNoOfCopies, tcFileName, lstPoaToNbfcBen);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();

@@ -38,9 +38,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getClientATGSEntirePDF(tcFileName, ccboDrCrSelection, dtpFromDate, dtpToDate, tcBasis, ref filepath);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
 

@@ -12,9 +12,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getPledgeHolding(tdHoldingupto, tdMarketdate, tcPledgefilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -42,9 +40,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getBenTransactionstmt(tnEntireexchange, tcExchange, tdStartdate, tdEnddate, tcBeneficiaryfilter, tnInclDirectpayout, tcUploadTrantype, tcScripfilter, tcClientfilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tcOptionType, tdMarketdate, tnIncludenotionalentries);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -73,9 +69,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosDematregister(tcSettlementfilter, tcTransactiontype, tdTransactiondate, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, tcScripfilter, tcClientfilter, IsZoom, ref p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -104,9 +98,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosPledgeRegister(tdStartdate, tdEnddate, tnFileType, tcOrderdataby, tncopies, tcfilename, OptionType, out p_OutputT, tnOnlyError);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -135,9 +127,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosNBFCRegister(tdTransactionDate, tcExchangBooktype, tcSettlementfilter, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -166,9 +156,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosNotionalRegister(tdTransactionDate, tcExchangBooktype, tcSettlementfilter, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -196,9 +184,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetNbfcLetters(todayDate, tcNbfcFirmnumber, tnUserdefined);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -226,9 +212,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).ExportNBFCPLedgeeRpt(FName, TelnoFen, PANNumber, dtTodayDate);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -256,9 +240,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getPOAIdeDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -318,9 +300,7 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (TwoTier)
-                        {
-                            mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosArbitrageSmry(tdStartdate, tdEnddate, tdMarketdate, tdProfitStartdate, tdProfitEnddate, tdProfitmarketdate, tnAngleselection, tnFileType, tncopies, tcfilename, OptionType, out p_OutputType);
-                        }
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                         else
                         {
                             var chClient = ServiceFactory.CreateMyReportsClient();
@@ -349,9 +329,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosActualProfitLoss(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmfilter, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, tdMarketdate, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -382,9 +360,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getWindowRptdemattrans(tcDatacriteria, tdStartdate, tdEnddate, tnIncludebeneficiary, tnEntireexchange, tcExchangecode, tnConfirmationStment, tnFileType, tncopies, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, PdfTF, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -414,9 +390,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosContractregister(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OrderBy, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -445,9 +419,7 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosBasket(tcFilename, tdTransactiondate, tnFileType, tncopies, tcfilename, OptionType, out p_OutputType);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
