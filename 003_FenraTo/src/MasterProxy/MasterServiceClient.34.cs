@@ -127,14 +127,6 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.UpdateDebarredEntityAsync(vDebarredEntity, useraction, userState));
         }
         
-        /// <summary>
-        /// tcOptiontype is passed exactly as given; nothing here compares it with a fixed set of
-        /// values.
-        /// </summary>
-        public void GetDpMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.GetDpMasterAsync(vRecordnumber, AllRecords, tcOptiontype, userState));
-        }
-        
         public void getClientlisttableAsync(string lcBankcode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => base.Channel.getClientlisttableAsync(lcBankcode, userState));
         }

@@ -6,7 +6,7 @@ namespace FenraTo.MasterProxy
         /// Convenience overload: passes a null userState, so the completed event's UserState is
         /// null and callers cannot tell concurrent calls apart by state.
         /// </summary>
-        public void UpdateDebarredAsync(string strGridRows, Model.time.DebarredEntityParam vDebarredEntity)
+        public void UpdateDebarredAsync(string strGridRows, Model.Paramaters.DebarredEntityParam vDebarredEntity)
         {
             this.UpdateDebarredAsync(strGridRows, vDebarredEntity, null);
         }
@@ -16,7 +16,7 @@ namespace FenraTo.MasterProxy
         /// only way to learn the result or the failure, because every exception is caught and
         /// passed through the event arguments instead of being thrown.
         /// </summary>
-        public void UpdateDebarredAsync(string strGridRows, Model.time.DebarredEntityParam vDebarredEntity, object userState)
+        public void UpdateDebarredAsync(string strGridRows, Model.Paramaters.DebarredEntityParam vDebarredEntity, object userState)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
@@ -280,7 +280,7 @@ namespace FenraTo.MasterProxy
         /// as getClients.
         /// </summary>
         public void GetDpMasterAsync(int? vRecordnumber, bool AllRecords, string tcOptiontype,
-        object userState)
+        object userState = null)
         {
             System.Threading.Tasks.Task.Factory.StartNew(() =>
             {

@@ -5,53 +5,8 @@ namespace FenraTo.QueryDataProxy {
 
     public partial interface QuanevoDataService {
         
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getSettlementDetails", ReplyAction="http://tempuri.org/QuanevoDataService/getSettlementDetailsResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getSettlementDetailsAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string OptionName);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getProbableShortage", ReplyAction="http://tempuri.org/QuanevoDataService/getProbableShortageResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getProbableShortageAsync(Model.ShortageDeliveryEntity param);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getShortageDelivery", ReplyAction="http://tempuri.org/QuanevoDataService/getShortageDeliveryResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getShortageDeliveryAsync(int tnAngleselection, int tnDatasessionid, string tcBackEnd, string tcMainstring, string tcSubstring, int tnOnlymismatch, string tcShortagecriteria, string tcExchangecode, string tcBooktypecode, int tnStartsettlement, string tcNodelfilter, string tcPhysicalfilter, string tcDematfilter, string tcSettlementfilter, string tcExcelFileName, string tcFirmFilter, string tcProductfilter, System.DateTime tdMarketdate);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getShortDeliveryDosFile", ReplyAction="http://tempuri.org/QuanevoDataService/getShortDeliveryDosFileResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getShortDeliveryDosFileAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getProbableShortDosFile", ReplyAction="http://tempuri.org/QuanevoDataService/getProbableShortDosFileResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getProbableShortDosFileAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/GetShortageReportName", ReplyAction="http://tempuri.org/QuanevoDataService/GetShortageReportNameResponse")]
-        System.Threading.Tasks.Task<string> GetShortageReportNameAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getAllCompanies", ReplyAction="http://tempuri.org/QuanevoDataService/getAllCompaniesResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getAllCompaniesAsync();
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getBenMaster", ReplyAction="http://tempuri.org/QuanevoDataService/getBenMasterResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getBenMasterAsync();
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getStockAcrossBeneficiary", ReplyAction="http://tempuri.org/QuanevoDataService/getStockAcrossBeneficiaryResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getStockAcrossBeneficiaryAsync(string tcExchangecode, string tcBendpcode, string tcBendpid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdMarketdate, string tcStartcode, string tcEndcode, string tcBackend, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireexchange, int tnEntiredp, int tnEntiredate, int tnEntireclients, int tnLasclients, int tnLastvaluation, int tnIlliquidpickup, System.DateTime tdIlliquiddate, string tcPerPoastring, string ExcelFileName, int tnEntirescrips, string tcStartscripcode, string tcEndscripcode, int tnEntireproduct, string tcProductcode, int tnSebimtfclients);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getBeneficiaryPOADosFile", ReplyAction="http://tempuri.org/QuanevoDataService/getBeneficiaryPOADosFileResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getBeneficiaryPOADosFileAsync(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, string tcExchangecode, string tcBendpcode, string tcBendpid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdMarketdate, string tcStartcode, string tcEndcode, string tcBackend, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireexchange, int tnEntiredp, int tnEntiredate, int tnEntireclients, int tnLasclients, int tnLastvaluation, int tnIlliquidpickup, System.DateTime tdIlliquiddate, string tcPerPoastring, Model.BeneficiaryPOAStockEntity o, int tnEntirescrips, string tcStartscripcode, string tcEndscripcode, int tnEntireproduct, string tcProductcode, int tnSebimtfclients);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getClientAccFilter", ReplyAction="http://tempuri.org/QuanevoDataService/getClientAccFilterResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getClientAccFilterAsync(int tnAngleselection, string lcFilter);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/ClientControlDetails", ReplyAction="http://tempuri.org/QuanevoDataService/ClientControlDetailsResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> ClientControlDetailsAsync();
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/ClientControlExchPref", ReplyAction="http://tempuri.org/QuanevoDataService/ClientControlExchPrefResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> ClientControlExchPrefAsync();
-
-        [System.ServiceModel.OperationContractAttribute(Action = "http://tempuri.org/QuanevoDataService/ClientControl", ReplyAction = "http://tempuri.org/QuanevoDataService/ClientControlResponse")]
-        System.Threading.Tasks.Task<ClientControlResponse> ClientControlAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorefirmnumber, int tnIgnoresubbroker, System.DateTime tdSpandate, int tnApplycredit, int tnIncludebenbalance, System.DateTime tdPoadate, string tcFirmfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFamilyfilter, string tcSubgroupfilter, string tcTeamleaderfilter, string tcIntroducerfilter, string tcRelmanagerfilter, string tcDealerfilter, System.DateTime tdMarketdate, int tnUptodate, string PreFinancialYear, int tnApprovedscrips);
-        
         [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/Clientcontrolbreakup", ReplyAction="http://tempuri.org/QuanevoDataService/ClientcontrolbreakupResponse")]
         Model.clsZipFile Clientcontrolbreakup(out string p_OutputType, int tnAngleselection, string tcMainstring, string tcSubstring, string tcFirmFilter, System.DateTime tdPoadate, int tnProductgroup, string tcClientcode, string tcBranchcode, int tnIgnorecusaaccount, double tnAboveage, System.DateTime tdMarketdate, System.DateTime tdSpandate);
-
-        [System.ServiceModel.OperationContractAttribute(Action = "http://tempuri.org/QuanevoDataService/Clientcontrolbreakup", ReplyAction = "http://tempuri.org/QuanevoDataService/ClientcontrolbreakupResponse")]
-        System.Threading.Tasks.Task<ClientcontrolbreakupResponse> ClientcontrolbreakupAsync(int tnAngleselection, string tcMainstring, string tcSubstring, string tcFirmFilter, System.DateTime tdPoadate, int tnProductgroup, string tcClientcode, string tcBranchcode, int tnIgnorecusaaccount, double tnAboveage, System.DateTime tdMarketdate, System.DateTime tdSpandate);
     }
 
     /// <remarks/>

@@ -1,4 +1,5 @@
 namespace FenraTo.ReportProgressDuplexProxy {
+    using Model;
     
     
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]

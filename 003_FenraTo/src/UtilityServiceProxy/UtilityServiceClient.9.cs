@@ -1,38 +1,6 @@
 namespace FenraTo.UtilityServiceProxy {
     public partial class UtilityServiceClient : System.ServiceModel.ClientBase<UtilityService>, UtilityService {
 
-        public void SaveChequeSetupAsync(System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lst, System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lstBank, System.Collections.Generic.List<Model.PrePrintChequeSetupSC> lstBranch, bool isGlobalSetting, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.SaveChequeSetupWorker(lst, lstBank, lstBranch, isGlobalSetting, userState));
-        }
-
-        public void getChequeSetupAsync(string tcBankCode, string tcBranchCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.getChequeSetupWorker(tcBankCode, tcBranchCode, userState));
-        }
-
-        public void getCBCodeForPrePrintWinAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.getCBCodeForPrePrintWinWorker(userState));
-        }
-
-        public void SaveChequeSetupWinAsync(global::PrePrintedChqWinSC lst, System.Collections.Generic.List<global::PrePrintedChqWinSC> lstBank, System.Collections.Generic.List<global::PrePrintedChqWinSC> lstBranch, bool ChkGlobalSetting, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.SaveChequeSetupWinWorker(lst, lstBank, lstBranch, ChkGlobalSetting, userState));
-        }
-
-        public void getChequeSetupWinAsync(string tcBankCode, string tcBranchCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.getChequeSetupWinWorker(tcBankCode, tcBranchCode, userState));
-        }
-
-        public void getExchangeBranchCodeAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.getExchangeBranchCodeWorker(userState));
-        }
-
-        public void getCommonContractSetupAsync(string tcExchCode, string tcBranchCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.getCommonContractSetupWorker(tcExchCode, tcBranchCode, userState));
-        }
-
-        public void SaveCommonContractSetupAsync(System.Collections.Generic.List<Model.PrePrintedCommonContractSC> lst, System.Collections.Generic.List<Model.PrePrintedCommonContractSC> lstExch, System.Collections.Generic.List<Model.PrePrintedCommonContractSC> lstBranch, bool isMergeContractSetting, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => this.SaveCommonContractSetupWorker(lst, lstExch, lstBranch, isMergeContractSetting, userState));
-        }
-
         public void SaveCommonContractNSDEXSetupAsync(System.Collections.Generic.List<Model.PrePrintedCommonContractNCDEXSC> lst, System.Collections.Generic.List<Model.PrePrintedCommonContractNCDEXSC> lstExch, System.Collections.Generic.List<Model.PrePrintedCommonContractNCDEXSC> lstBranch, bool isMergeContractSetting, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(() => this.SaveCommonContractNSDEXSetupWorker(lst, lstExch, lstBranch, isMergeContractSetting, userState));
         }

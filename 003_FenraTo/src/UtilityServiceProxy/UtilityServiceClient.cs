@@ -218,7 +218,7 @@ namespace FenraTo.UtilityServiceProxy {
             return base.Channel.LienPayinPayoutDetails(out NextTrdDate);
         }
         
-        public void SaveLienGridValue(System.Collections.Generic.List<Model.UtilitySC.LienPayinPayoutSC> loParam) {
+        public void SaveLienGridValue(System.Collections.Generic.List<Model.LienPayinPayoutSC> loParam) {
             base.Channel.SaveLienGridValue(loParam);
         }
         
@@ -358,7 +358,7 @@ namespace FenraTo.UtilityServiceProxy {
             return base.Channel.GetClient(startDate, endDate);
         }
         
-        public Model.clsZipFile GenerateContract(out System.Collections.Generic.List<string> VFilePaths, out string vXmlFilePath, out string datPath, out string VOpenPosFile, out string VFinanceBalFile, System.DateTime startDate, System.DateTime endDate, System.Collections.Generic.List<Model.getSettlementMaster> lstFinalSettle, System.Collections.Generic.List<Model.UtilitySC.ContractFileGenerationSc> lstFinalClient, int tnIgnoreinstitution, int tnIgnoresubbroker, int tnPrintbouncedcontract, int tnOnlyfailures, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcDigitalprovider, string tcreportLoc, int tnOnlyEConfirm, string ReportLocation, int tnAnglselection, int tnGSTContract, int tnEnableclearcorp) {
+        public Model.clsZipFile GenerateContract(out System.Collections.Generic.List<string> VFilePaths, out string vXmlFilePath, out string datPath, out string VOpenPosFile, out string VFinanceBalFile, System.DateTime startDate, System.DateTime endDate, System.Collections.Generic.List<Model.getSettlementMaster> lstFinalSettle, System.Collections.Generic.List<Model.ContractFileGenerationSc> lstFinalClient, int tnIgnoreinstitution, int tnIgnoresubbroker, int tnPrintbouncedcontract, int tnOnlyfailures, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcDigitalprovider, string tcreportLoc, int tnOnlyEConfirm, string ReportLocation, int tnAnglselection, int tnGSTContract, int tnEnableclearcorp) {
             return base.Channel.GenerateContract(out VFilePaths, out vXmlFilePath, out datPath, out VOpenPosFile, out VFinanceBalFile, startDate, endDate, lstFinalSettle, lstFinalClient, tnIgnoreinstitution, tnIgnoresubbroker, tnPrintbouncedcontract, tnOnlyfailures, tnIgnoreeconfirm, tnIgnoreFamily, tcDigitalprovider, tcreportLoc, tnOnlyEConfirm, ReportLocation, tnAnglselection, tnGSTContract, tnEnableclearcorp);
         }
         
