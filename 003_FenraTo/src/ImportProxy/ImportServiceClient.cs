@@ -1,5 +1,4 @@
 using System;
-using BLL = LD.BLL;
 using System.Windows;
 using System.Collections.Generic;
 

@@ -3,7 +3,6 @@ namespace FenraTo.MainReportProxy {
 
     using Model;
 
-    using BindableBase = DevExpress.Mvvm.BindableBase;
 
 
     [ServiceContract(Namespace="", ConfigurationName="MainReportProxy.MainReportsService")]

@@ -1104,3 +1104,22 @@ namespace FenraTo.QueryDataProxy {
         }
     }
 }
+
+namespace FenraTo.QueryDataProxy {
+    
+    public class getClientlisttableCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        public getClientlisttableCompletedEventArgs(object[] results, System.Exception exception, bool cancelled, object userState) : 
+                base(exception, cancelled, userState) {
+            this.results = results;
+        }
+        
+        public Model.clsZipFile Result {
+            get {
+                return ((Model.clsZipFile)(this.results[0]));
+            }
+        }
+    }
+}
