@@ -11,7 +11,7 @@ namespace Model
         public double nCreditamt { get; set; }
 
         [DataMember]
-        public decimal nDebitamt { get; set; }
+        public int nDebitamt { get; set; }
 
         [DataMember]
         public double nEntrynumber { get; set; }
@@ -29,7 +29,7 @@ namespace Model
         public double nBankreco { get; set; }
 
         [DataMember]
-        public string transactionDate { get; set; }
+        public DateTime transactionDate { get; set; }
 
         [DataMember]
         public string cVouchernumber { get; set; }

@@ -20,10 +20,10 @@ namespace Model
         public double nCreditamount { get; set; }
 
         [DataMember]
-        public double nDebitamount { get; set; }
+        public decimal nDebitamount { get; set; }
 
         [DataMember]
-        public string transactionDate { get; set; }
+        public DateTime transactionDate { get; set; }
 
         [DataMember]
         public double nBankreco { get; set; }

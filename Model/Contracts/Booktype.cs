@@ -44,6 +44,9 @@ namespace Model
         public string EXCODE { get; set; }
 
         [DataMember]
-        public string NEXCHCD { get; set; }
+        public int NEXCHCD { get; set; }
+
+        [DataMember]
+        public string BOOKTYPEBROK { get; set; }
     }
 }

@@ -17,7 +17,7 @@ namespace Model
         public string IGNORECLIENT { get; set; }
 
         [DataMember]
-        public string MARKET { get; set; }
+        public int MARKET { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }
@@ -92,7 +92,7 @@ namespace Model
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string PERCDIFFERENCESOLD { get; set; }
+        public int PERCDIFFERENCESOLD { get; set; }
 
         [DataMember]
         public string Rowcolor { get; set; }

@@ -8,18 +8,21 @@ namespace Model
     public class ModNBFCtoSecuritiesGrid
     {
         [DataMember]
-        public sbyte totalDrBalance { get; set; }
+        public double totalDrBalance { get; set; }
 
         [DataMember]
-        public sbyte NMAXIMUMALLOWED { get; set; }
+        public double NMAXIMUMALLOWED { get; set; }
 
         [DataMember]
-        public sbyte paymentRatio { get; set; }
+        public double paymentRatio { get; set; }
 
         [DataMember]
-        public string limitAllowed { get; set; }
+        public int limitAllowed { get; set; }
 
         [DataMember]
         public int limitSanctioned { get; set; }
+
+        [DataMember]
+        public string SaveFlag { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public double Marketrate { get; set; }
 
         [DataMember]
-        public string Quantity { get; set; }
+        public double Quantity { get; set; }
 
         [DataMember]
         public double Netrate { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class POAtoNBFCSC
     {
         [DataMember]
-        public string NSTKPICKUP { get; set; }
+        public int NSTKPICKUP { get; set; }
 
         [DataMember]
-        public string NTOBEHOLD { get; set; }
+        public int NTOBEHOLD { get; set; }
 
         [DataMember]
         public string CCLIENTNAME { get; set; }

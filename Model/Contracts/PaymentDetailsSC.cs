@@ -26,10 +26,10 @@ namespace Model
         public int NCHEQUETO { get; set; }
 
         [DataMember]
-        public string DENDDATE { get; set; }
+        public DateTime DENDDATE { get; set; }
 
         [DataMember]
-        public string DSTARTDATE { get; set; }
+        public DateTime DSTARTDATE { get; set; }
 
         [DataMember]
         public string FIBSACCT { get; set; }
@@ -57,5 +57,26 @@ namespace Model
 
         [DataMember]
         public int NPHYCHEQUENO { get; set; }
+
+        [DataMember]
+        public string CPRINTOUTLAYOUT { get; set; }
+
+        [DataMember]
+        public string CTERMINAL { get; set; }
+
+        [DataMember]
+        public string LDOMAINEXP { get; set; }
+
+        [DataMember]
+        public string LENCRYPTION { get; set; }
+
+        [DataMember]
+        public string LPAUSE { get; set; }
+
+        [DataMember]
+        public string LPLAINCHEQUE { get; set; }
+
+        [DataMember]
+        public string LPRINTCLINAMENO { get; set; }
     }
 }

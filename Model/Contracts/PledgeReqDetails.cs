@@ -11,7 +11,7 @@ namespace Model
         public double NQUANTITYPASSED { get; set; }
 
         [DataMember]
-        public string NBALANCEQTY { get; set; }
+        public double NBALANCEQTY { get; set; }
 
         [DataMember]
         public int Indexvalue { get; set; }

@@ -15,5 +15,8 @@ namespace Model
 
         [DataMember]
         public string NROLEINDEX { get; set; }
+
+        [DataMember]
+        public string CROLENAME { get; set; }
     }
 }

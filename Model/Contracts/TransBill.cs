@@ -23,12 +23,12 @@ namespace Model
         public string GROUPNAME { get; set; }
 
         [DataMember]
-        public string BillDate { get; set; }
+        public DateTime? BillDate { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }
 
         [DataMember]
-        public decimal VALLAN { get; set; }
+        public double VALLAN { get; set; }
     }
 }

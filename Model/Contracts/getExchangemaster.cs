@@ -84,5 +84,17 @@ namespace Model
 
         [DataMember]
         public int NREASONCODE { get; set; }
+
+        [DataMember]
+        public string EXCHBROK { get; set; }
+
+        [DataMember]
+        public string ExchCode { get; set; }
+
+        [DataMember]
+        public string Exchange { get; set; }
+
+        [DataMember]
+        public string tcExchangecode { get; set; }
     }
 }

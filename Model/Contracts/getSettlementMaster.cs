@@ -17,7 +17,7 @@ namespace Model
         public string EXCHCODE { get; set; }
 
         [DataMember]
-        public double VALLAN { get; set; }
+        public int VALLAN { get; set; }
 
         [DataMember]
         public string OPERATION { get; set; }
@@ -114,5 +114,47 @@ namespace Model
 
         [DataMember]
         public string tcsegcode { get; set; }
+
+        [DataMember]
+        public string BBILLFILE { get; set; }
+
+        [DataMember]
+        public string BDAILYMARGINFILE { get; set; }
+
+        [DataMember]
+        public string BDEMATIOFILE { get; set; }
+
+        [DataMember]
+        public string BFINANCIALPOSTING { get; set; }
+
+        [DataMember]
+        public string BHAVALAFILE { get; set; }
+
+        [DataMember]
+        public string BNODELIVERYFILE { get; set; }
+
+        [DataMember]
+        public string BOOKTYPE { get; set; }
+
+        [DataMember]
+        public string BSAUDAFILE { get; set; }
+
+        [DataMember]
+        public string BSHAREIOFILE { get; set; }
+
+        [DataMember]
+        public string BVOLATILITYFILE { get; set; }
+
+        [DataMember]
+        public string EXCHANGE { get; set; }
+
+        [DataMember]
+        public string SEGMENT { get; set; }
+
+        [DataMember]
+        public string SETTLEMENT_NO { get; set; }
+
+        [DataMember]
+        public string SETTLEMENT_NO_NEXT { get; set; }
     }
 }
