@@ -5,8 +5,6 @@ namespace FenraTo.QueryDataProxy {
 
     public partial interface QuanevoDataService {
         
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/Clientcontrolbreakup", ReplyAction="http://tempuri.org/QuanevoDataService/ClientcontrolbreakupResponse")]
-        Model.clsZipFile Clientcontrolbreakup(out string p_OutputType, int tnAngleselection, string tcMainstring, string tcSubstring, string tcFirmFilter, System.DateTime tdPoadate, int tnProductgroup, string tcClientcode, string tcBranchcode, int tnIgnorecusaaccount, double tnAboveage, System.DateTime tdMarketdate, System.DateTime tdSpandate);
     }
 
     /// <remarks/>

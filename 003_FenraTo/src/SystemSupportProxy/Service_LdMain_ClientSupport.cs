@@ -208,11 +208,7 @@ namespace FenraTo.SystemSupportProxy {
 [System.ServiceModel.ServiceContractAttribute(ConfigurationName="SystemSupportProxy.SystemSupportService")]
 public partial interface SystemSupportService {
     
-    [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/SystemSupportService/saveResetMemoNumber", ReplyAction="http://tempuri.org/SystemSupportService/saveResetMemoNumberResponse")]
-    System.Threading.Tasks.Task<string> saveResetMemoNumberAsync(FenraTo.SystemSupportProxy.TransactionMemoNumber reset);
     
-    [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/SystemSupportService/saveResetSuffix", ReplyAction="http://tempuri.org/SystemSupportService/saveResetSuffixResponse")]
-    System.Threading.Tasks.Task<string> saveResetSuffixAsync(string acType, string acTDate, string acFDate, string acPDate, string acOption, int anRno, string acProductCode);
 }
 
 [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
