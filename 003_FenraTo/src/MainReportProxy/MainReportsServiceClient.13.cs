@@ -19,26 +19,53 @@ namespace FenraTo.MainReportProxy
             add { abzb += value; }
             remove { abzb -= value; }
         }
-        #endregion
-        #region ExportExcBankAccBal
 
-        public event ExportExcBankAccBalCompletedEventHandler ExportExcBankAccBalCompleted;
-        #endregion
-        #region getPreFinancialYear
+        /// <summary>
+        /// Backed by abzc. Keep the pairing of each event with its own field unique, or one
+        /// completion would reach another event's handlers.
+        /// </summary>
+        public event EventHandler<ExportExcBankAccBalCompletedEventArgs> ExportExcBankAccBalCompleted
+        {
+            add { abzc += value; }
+            remove { abzc -= value; }
+        }
 
-        public event getPreFinancialYearCompletedEventHandler getPreFinancialYearCompleted;
-        #endregion
-        #region SaveActiveflag
+        /// <summary>
+        /// Backed by abzd.
+        /// </summary>
+        public event EventHandler<getPreFinancialYearCompletedEventArgs> getPreFinancialYearCompleted
+        {
+            add { abzd += value; }
+            remove { abzd -= value; }
+        }
 
-        public event SaveActiveflagCompletedEventHandler SaveActiveflagCompleted;
-        #endregion
-        #region GetRolesDetails
+        /// <summary>
+        /// Backed by abze.
+        /// </summary>
+        public event EventHandler<SaveActiveflagCompletedEventArgs> SaveActiveflagCompleted
+        {
+            add { abze += value; }
+            remove { abze -= value; }
+        }
 
-        public event GetRolesDetailsCompletedEventHandler GetRolesDetailsCompleted;
-        #endregion
-        #region getSYDALIASuperSaver
+        /// <summary>
+        /// Backed by abzf.
+        /// </summary>
+        public event EventHandler<GetRolesDetailsCompletedEventArgs> GetRolesDetailsCompleted
+        {
+            add { abzf += value; }
+            remove { abzf -= value; }
+        }
 
-        public event getSYDALIASuperSaverCompletedEventHandler getSYDALIASuperSaverCompleted;
+        /// <summary>
+        /// Backed by abzg. No Async starter for this event appears in this part of the class, so
+        /// nothing here raises it.
+        /// </summary>
+        public event EventHandler<getSYDALIASuperSaverCompletedEventArgs> getSYDALIASuperSaverCompleted
+        {
+            add { abzg += value; }
+            remove { abzg -= value; }
+        }
 
         /// <summary>
         /// Starts the settlement-master request on the thread pool. userState is carried through

@@ -30,20 +30,77 @@ namespace FenraTo.MasterProxy {
                 current = System.Threading.Interlocked.CompareExchange(ref handler, updated, previous);
             } while ((object)current != (object)previous);
         }
-        
-        public event GetBeneficiaryMasterCompletedEventHandler GetBeneficiaryMasterCompleted;
-        
-        public event BeneficiaryMasterDetailsCompletedEventHandler BeneficiaryMasterDetailsCompleted;
-        
-        public event GetBeneficiaryDetailsCompletedEventHandler GetBeneficiaryDetailsCompleted;
-        
-        public event SearchBeneficiaryMasterCompletedEventHandler SearchBeneficiaryMasterCompleted;
-        
-        public event getCTCLterminalDetailsCompletedEventHandler getCTCLterminalDetailsCompleted;
-        
-        public event ExProcCTCLterminalCompletedEventHandler ExProcCTCLterminalCompleted;
-        
-        public event GetDosCTCLTerminalCompletedEventHandler GetDosCTCLTerminalCompleted;
+
+        /// <summary>
+        /// Every event below follows the same pattern, each over its own backing field. Subscribe
+        /// and unsubscribe go through UpdateHandler, so screens on different threads can attach or
+        /// detach at the same time without losing a handler. The matching remove must name the same
+        /// field as its add, or detaching would miss the handler.
+        /// </summary>
+        public event System.EventHandler<GetBeneficiaryMasterCompletedEventArgs> GetBeneficiaryMasterCompleted {
+            add {
+                // The subscribe flag picks Combine. Swapping it with the remove accessor's flag
+                // would turn subscribing into unsubscribing.
+                UpdateHandler(ref this.acft, value, true);
+            }
+            remove {
+                UpdateHandler(ref this.acft, value, false);
+            }
+        }
+
+        public event System.EventHandler<BeneficiaryMasterDetailsCompletedEventArgs> BeneficiaryMasterDetailsCompleted {
+            add {
+                UpdateHandler(ref this.acfu, value, true);
+            }
+            remove {
+                UpdateHandler(ref this.acfu, value, false);
+            }
+        }
+
+        public event System.EventHandler<GetBeneficiaryDetailsCompletedEventArgs> GetBeneficiaryDetailsCompleted {
+            add {
+                UpdateHandler(ref this.acfv, value, true);
+            }
+            remove {
+                UpdateHandler(ref this.acfv, value, false);
+            }
+        }
+
+        public event System.EventHandler<SearchBeneficiaryMasterCompletedEventArgs> SearchBeneficiaryMasterCompleted {
+            add {
+                UpdateHandler(ref this.acfw, value, true);
+            }
+            remove {
+                UpdateHandler(ref this.acfw, value, false);
+            }
+        }
+
+        public event System.EventHandler<getCTCLterminalDetailsCompletedEventArgs> getCTCLterminalDetailsCompleted {
+            add {
+                UpdateHandler(ref this.acfx, value, true);
+            }
+            remove {
+                UpdateHandler(ref this.acfx, value, false);
+            }
+        }
+
+        public event System.EventHandler<ExProcCTCLterminalCompletedEventArgs> ExProcCTCLterminalCompleted {
+            add {
+                UpdateHandler(ref this.acfy, value, true);
+            }
+            remove {
+                UpdateHandler(ref this.acfy, value, false);
+            }
+        }
+
+        public event System.EventHandler<GetDosCTCLTerminalCompletedEventArgs> GetDosCTCLTerminalCompleted {
+            add {
+                UpdateHandler(ref this.acfz, value, true);
+            }
+            remove {
+                UpdateHandler(ref this.acfz, value, false);
+            }
+        }
 
         public event System.EventHandler<getDirectClientMasterDetailsCompletedEventArgs> getDirectClientMasterDetailsCompleted {
             add {

@@ -6,20 +6,172 @@ namespace FenraTo.MasterProxy {
     /// </summary>
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
 
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetSetupAccountsMasterCompletedEventArgs> GetSetupAccountsMasterCompleted;
+        /// <summary>
+        /// GetSetupAccountsMasterCompleted tamamlanma olayı gerçekleştiğinde oluşturulur.
+        /// </summary>
+        public event System.EventHandler<GetSetupAccountsMasterCompletedEventArgs> GetSetupAccountsMasterCompleted {
+            // Subscribing never takes a lock. The handler list is published by an atomic
+            // compare-and-swap that is retried until no other thread has replaced the list in
+            // between. Subscribers on any thread therefore never lose each other's handlers.
+            add {
+                // This is a plain read of the current list, which may be null when nobody is
+                // subscribed. It is only the first guess; the compare-and-swap below decides
+                // whether the guess was still current.
+                System.EventHandler<GetSetupAccountsMasterCompletedEventArgs> inValue = this.achj;
+                System.EventHandler<GetSetupAccountsMasterCompletedEventArgs> comparand = inValue;
+                do {
+                    // Each pass records which list the new value is built from. The swap may then
+                    // succeed only if the field still holds exactly that instance.
+                    comparand = inValue;
+                    // Delegate.Combine builds a new delegate and leaves the old list untouched. A
+                    // caller already invoking the old list sees a stable snapshot. CompareExchange
+                    // returns whatever the field held before the call. If that equals comparand,
+                    // the new list was stored and the loop ends. Otherwise another thread changed
+                    // the field, and the loop rebuilds from the returned list. Combining with a
+                    // null value leaves the list as it was. Adding the same handler twice means it
+                    // runs twice.
+                    inValue = System.Threading.Interlocked.CompareExchange(ref this.achj, ((System.EventHandler<GetSetupAccountsMasterCompletedEventArgs>)(System.Delegate.Combine(comparand, value))), comparand);
+                }
+                while ((object.ReferenceEquals(inValue, comparand) == false));
+            }
+            // Unsubscribing uses the same retry loop as subscribing, so a concurrent add and
+            // remove cannot overwrite one another.
+            remove {
+                System.EventHandler<GetSetupAccountsMasterCompletedEventArgs> inValue = this.achj;
+                System.EventHandler<GetSetupAccountsMasterCompletedEventArgs> comparand = inValue;
+                do {
+                    comparand = inValue;
+                    // Delegate.Remove takes out the last occurrence of the handler. If the handler
+                    // is not in the list, the list comes back unchanged and the swap still
+                    // succeeds. Removing the only handler leaves null in the field, so raising
+                    // code must check for null before invoking.
+                    inValue = System.Threading.Interlocked.CompareExchange(ref this.achj, ((System.EventHandler<GetSetupAccountsMasterCompletedEventArgs>)(System.Delegate.Remove(comparand, value))), comparand);
+                }
+                while ((object.ReferenceEquals(inValue, comparand) == false));
+            }
+        }
 
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetDosSetupAccountsMasterCompletedEventArgs> GetDosSetupAccountsMasterCompleted;
+        /// <summary>
+        /// GetDosSetupAccountsMasterCompleted tamamlanma olayı gerçekleştiğinde oluşturulur.
+        /// </summary>
+        public event System.EventHandler<GetDosSetupAccountsMasterCompletedEventArgs> GetDosSetupAccountsMasterCompleted {
+            // This uses the same lock-free pattern as GetSetupAccountsMasterCompleted. A swap that
+            // another thread wins is retried on the list that thread stored.
+            add {
+                System.EventHandler<GetDosSetupAccountsMasterCompletedEventArgs> inValue = this.achk;
+                System.EventHandler<GetDosSetupAccountsMasterCompletedEventArgs> comparand = inValue;
+                do {
+                    comparand = inValue;
+                    // The swap succeeds only while the field still holds comparand. The return
+                    // value is the list actually present, and it feeds the next attempt.
+                    inValue = System.Threading.Interlocked.CompareExchange(ref this.achk, ((System.EventHandler<GetDosSetupAccountsMasterCompletedEventArgs>)(System.Delegate.Combine(comparand, value))), comparand);
+                }
+                while ((object.ReferenceEquals(inValue, comparand) == false));
+            }
+            // Removal is retried the same way. Removing a handler that was never added changes
+            // nothing.
+            remove {
+                System.EventHandler<GetDosSetupAccountsMasterCompletedEventArgs> inValue = this.achk;
+                System.EventHandler<GetDosSetupAccountsMasterCompletedEventArgs> comparand = inValue;
+                do {
+                    comparand = inValue;
+                    // When the last handler is removed, null is stored here.
+                    inValue = System.Threading.Interlocked.CompareExchange(ref this.achk, ((System.EventHandler<GetDosSetupAccountsMasterCompletedEventArgs>)(System.Delegate.Remove(comparand, value))), comparand);
+                }
+                while ((object.ReferenceEquals(inValue, comparand) == false));
+            }
+        }
 
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetSetupAccountsDetailsCompletedEventArgs> GetSetupAccountsDetailsCompleted;
+        /// <summary>
+        /// GetSetupAccountsDetailsCompleted tamamlanma olayı gerçekleştiğinde oluşturulur.
+        /// </summary>
+        public event System.EventHandler<GetSetupAccountsDetailsCompletedEventArgs> GetSetupAccountsDetailsCompleted {
+            // Subscriptions can arrive from any thread. The compare-and-swap loop below keeps
+            // every concurrent addition.
+            add {
+                System.EventHandler<GetSetupAccountsDetailsCompletedEventArgs> inValue = this.achl;
+                System.EventHandler<GetSetupAccountsDetailsCompletedEventArgs> comparand = inValue;
+                do {
+                    comparand = inValue;
+                    // Combine returns a new list instance, so a raise already in progress still
+                    // runs the handlers it started with.
+                    inValue = System.Threading.Interlocked.CompareExchange(ref this.achl, ((System.EventHandler<GetSetupAccountsDetailsCompletedEventArgs>)(System.Delegate.Combine(comparand, value))), comparand);
+                }
+                while ((object.ReferenceEquals(inValue, comparand) == false));
+            }
+            // Unsubscribe is also lock-free. A concurrent change makes the loop start again from
+            // the newer list.
+            remove {
+                System.EventHandler<GetSetupAccountsDetailsCompletedEventArgs> inValue = this.achl;
+                System.EventHandler<GetSetupAccountsDetailsCompletedEventArgs> comparand = inValue;
+                do {
+                    comparand = inValue;
+                    // If the handler was added more than once, only its last occurrence is removed
+                    // per call.
+                    inValue = System.Threading.Interlocked.CompareExchange(ref this.achl, ((System.EventHandler<GetSetupAccountsDetailsCompletedEventArgs>)(System.Delegate.Remove(comparand, value))), comparand);
+                }
+                while ((object.ReferenceEquals(inValue, comparand) == false));
+            }
+        }
 
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.SearchSetupAccountMasterCompletedEventArgs> SearchSetupAccountMasterCompleted;
+        /// <summary>
+        /// SearchSetupAccountMasterCompleted tamamlanma olayı gerçekleştiğinde oluşturulur.
+        /// </summary>
+        public event System.EventHandler<SearchSetupAccountMasterCompletedEventArgs> SearchSetupAccountMasterCompleted {
+            // This uses the same retry-until-unchanged subscription as the events above.
+            add {
+                System.EventHandler<SearchSetupAccountMasterCompletedEventArgs> inValue = this.achm;
+                System.EventHandler<SearchSetupAccountMasterCompletedEventArgs> comparand = inValue;
+                do {
+                    comparand = inValue;
+                    // The loop ends only when the returned value is the same instance as
+                    // comparand, which means this thread's list was stored.
+                    inValue = System.Threading.Interlocked.CompareExchange(ref this.achm, ((System.EventHandler<SearchSetupAccountMasterCompletedEventArgs>)(System.Delegate.Combine(comparand, value))), comparand);
+                }
+                while ((object.ReferenceEquals(inValue, comparand) == false));
+            }
+            // Removal uses the same retry pattern.
+            remove {
+                System.EventHandler<SearchSetupAccountMasterCompletedEventArgs> inValue = this.achm;
+                System.EventHandler<SearchSetupAccountMasterCompletedEventArgs> comparand = inValue;
+                do {
+                    comparand = inValue;
+                    // The field becomes null once no handlers remain.
+                    inValue = System.Threading.Interlocked.CompareExchange(ref this.achm, ((System.EventHandler<SearchSetupAccountMasterCompletedEventArgs>)(System.Delegate.Remove(comparand, value))), comparand);
+                }
+                while ((object.ReferenceEquals(inValue, comparand) == false));
+            }
+        }
 
-        /// <remarks/>
-        public event System.EventHandler<FenraTo.MasterProxy.GetSetupAccountMasterUpdateCompletedEventArgs> GetSetupAccountMasterUpdateCompleted;
+        /// <summary>
+        /// GetSetupAccountMasterUpdateCompleted tamamlanma olayı gerçekleştiğinde oluşturulur.
+        /// </summary>
+        public event System.EventHandler<GetSetupAccountMasterUpdateCompletedEventArgs> GetSetupAccountMasterUpdateCompleted {
+            // Add is atomic with respect to other adds and removes on this event.
+            add {
+                System.EventHandler<GetSetupAccountMasterUpdateCompletedEventArgs> inValue = this.achn;
+                System.EventHandler<GetSetupAccountMasterUpdateCompletedEventArgs> comparand = inValue;
+                do {
+                    comparand = inValue;
+                    // A lost race makes the loop repeat with the list the other thread stored. The
+                    // loop never stores a list built from a stale read.
+                    inValue = System.Threading.Interlocked.CompareExchange(ref this.achn, ((System.EventHandler<GetSetupAccountMasterUpdateCompletedEventArgs>)(System.Delegate.Combine(comparand, value))), comparand);
+                }
+                while ((object.ReferenceEquals(inValue, comparand) == false));
+            }
+            // Remove is atomic with respect to other adds and removes on this event.
+            remove {
+                System.EventHandler<GetSetupAccountMasterUpdateCompletedEventArgs> inValue = this.achn;
+                System.EventHandler<GetSetupAccountMasterUpdateCompletedEventArgs> comparand = inValue;
+                do {
+                    comparand = inValue;
+                    // Removing an absent handler stores the same instance back, and the loop exits
+                    // after one pass.
+                    inValue = System.Threading.Interlocked.CompareExchange(ref this.achn, ((System.EventHandler<GetSetupAccountMasterUpdateCompletedEventArgs>)(System.Delegate.Remove(comparand, value))), comparand);
+                }
+                while ((object.ReferenceEquals(inValue, comparand) == false));
+            }
+        }
 
         /// <summary>
         /// GetCashCompanyMasterViewCompleted tamamlanma olayı gerçekleştiğinde oluşturulur.
