@@ -201,56 +201,8 @@ namespace FenraTo.AddonProxy
         {
             return base.Channel.GetRolesDetails(AddRole, EditRole, DeleteRole);
         }
-
-        /// <summary>
-        /// Subscription for this event is lock-free. The accessor reads the backing field, builds a
-        /// new combined delegate and swaps it in only if the field still holds the value it read.
-        /// Delegates are immutable, so a handler list is never edited in place.
-        /// </summary>
-        public event EventHandler<GetNewVersionNoCompletedEventArgs> GetNewVersionNoCompleted
-        {
-            add
-            {
-                // Holds the value this pass expects to find in the field. CompareExchange compares
-                // against it, and the loop tests it to decide whether to retry.
-                EventHandler<GetNewVersionNoCompletedEventArgs> handler2;
-                EventHandler<GetNewVersionNoCompletedEventArgs> getNewVersionNoCompleted = this.aayu;
-                do
-                {
-                    // Each retry starts from the value CompareExchange last returned, so a handler
-                    // added or removed by another thread is kept rather than overwritten.
-                    handler2 = getNewVersionNoCompleted;
-                    // Delegate.Combine with a null field returns the new handler alone. With a
-                    // null value it returns the field unchanged. Adding the same handler twice
-                    // puts it in the list twice, and it is then invoked twice.
-                    EventHandler<GetNewVersionNoCompletedEventArgs> handler3 = (EventHandler<GetNewVersionNoCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    // CompareExchange writes the combined delegate only if the field still equals
-                    // the value read. It always returns what the field held before the call, so a
-                    // mismatch means another thread won the race and the loop runs again.
-                    getNewVersionNoCompleted = Interlocked.CompareExchange<EventHandler<GetNewVersionNoCompletedEventArgs>>(ref this.aayu, handler3, handler2);
-                }
-                while (getNewVersionNoCompleted != handler2);
-            }
-            // Removal follows the same compare-and-swap pattern as add, so concurrent add and
-            // remove calls cannot lose each other's changes.
-            remove
-            {
-                EventHandler<GetNewVersionNoCompletedEventArgs> handler2;
-                EventHandler<GetNewVersionNoCompletedEventArgs> getNewVersionNoCompleted = this.aayu;
-                do
-                {
-                    handler2 = getNewVersionNoCompleted;
-                    // Delegate.Remove takes out only the last occurrence of the handler. Removing
-                    // a handler that was never added returns the list unchanged, and removing the
-                    // only handler leaves the field null.
-                    EventHandler<GetNewVersionNoCompletedEventArgs> handler3 = (EventHandler<GetNewVersionNoCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    // If another thread changed the field after it was read, the swap is skipped
-                    // and the loop retries from the returned value.
-                    getNewVersionNoCompleted = Interlocked.CompareExchange<EventHandler<GetNewVersionNoCompletedEventArgs>>(ref this.aayu, handler3, handler2);
-                }
-                while (getNewVersionNoCompleted != handler2);
-            }
-        }
+        
+        public event System.EventHandler<GetNewVersionNoCompletedEventArgs> GetNewVersionNoCompleted;
 
         /// <summary>
         /// Uses the same lock-free add and remove loop as GetNewVersionNoCompleted, over its own
@@ -284,101 +236,12 @@ namespace FenraTo.AddonProxy
                 while (logoutCompleted != handler2);
             }
         }
-
-        /// <summary>
-        /// Same compare-and-swap subscription pattern, over this event's own backing field. A
-        /// duplicate add is invoked twice, and each remove drops one copy.
-        /// </summary>
-        public event EventHandler<CheckConnCompletedEventArgs> CheckConnCompleted
-        {
-            add
-            {
-                EventHandler<CheckConnCompletedEventArgs> handler2;
-                EventHandler<CheckConnCompletedEventArgs> checkConnCompleted = this.aayw;
-                do
-                {
-                    handler2 = checkConnCompleted;
-                    EventHandler<CheckConnCompletedEventArgs> handler3 = (EventHandler<CheckConnCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    checkConnCompleted = Interlocked.CompareExchange<EventHandler<CheckConnCompletedEventArgs>>(ref this.aayw, handler3, handler2);
-                }
-                while (checkConnCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<CheckConnCompletedEventArgs> handler2;
-                EventHandler<CheckConnCompletedEventArgs> checkConnCompleted = this.aayw;
-                do
-                {
-                    handler2 = checkConnCompleted;
-                    EventHandler<CheckConnCompletedEventArgs> handler3 = (EventHandler<CheckConnCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    checkConnCompleted = Interlocked.CompareExchange<EventHandler<CheckConnCompletedEventArgs>>(ref this.aayw, handler3, handler2);
-                }
-                while (checkConnCompleted != handler2);
-            }
-        }
-
-        /// <summary>
-        /// Same lock-free subscription loop. Removing a handler that is not subscribed leaves the
-        /// field unchanged.
-        /// </summary>
-        public event EventHandler<DownloadPdfZipCompletedEventArgs> DownloadPdfZipCompleted
-        {
-            add
-            {
-                EventHandler<DownloadPdfZipCompletedEventArgs> handler2;
-                EventHandler<DownloadPdfZipCompletedEventArgs> downloadPdfZipCompleted = this.aayx;
-                do
-                {
-                    handler2 = downloadPdfZipCompleted;
-                    EventHandler<DownloadPdfZipCompletedEventArgs> handler3 = (EventHandler<DownloadPdfZipCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    downloadPdfZipCompleted = Interlocked.CompareExchange<EventHandler<DownloadPdfZipCompletedEventArgs>>(ref this.aayx, handler3, handler2);
-                }
-                while (downloadPdfZipCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<DownloadPdfZipCompletedEventArgs> handler2;
-                EventHandler<DownloadPdfZipCompletedEventArgs> downloadPdfZipCompleted = this.aayx;
-                do
-                {
-                    handler2 = downloadPdfZipCompleted;
-                    EventHandler<DownloadPdfZipCompletedEventArgs> handler3 = (EventHandler<DownloadPdfZipCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    downloadPdfZipCompleted = Interlocked.CompareExchange<EventHandler<DownloadPdfZipCompletedEventArgs>>(ref this.aayx, handler3, handler2);
-                }
-                while (downloadPdfZipCompleted != handler2);
-            }
-        }
-
-        /// <summary>
-        /// Same compare-and-swap subscription pattern, over this event's own backing field.
-        /// </summary>
-        public event EventHandler<WELTEZASingleSignCompletedEventArgs> WELTEZASingleSignCompleted
-        {
-            add
-            {
-                EventHandler<WELTEZASingleSignCompletedEventArgs> handler2;
-                EventHandler<WELTEZASingleSignCompletedEventArgs> welteZaSingleSignCompleted = this.aayy;
-                do
-                {
-                    handler2 = welteZaSingleSignCompleted;
-                    EventHandler<WELTEZASingleSignCompletedEventArgs> handler3 = (EventHandler<WELTEZASingleSignCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    welteZaSingleSignCompleted = Interlocked.CompareExchange<EventHandler<WELTEZASingleSignCompletedEventArgs>>(ref this.aayy, handler3, handler2);
-                }
-                while (welteZaSingleSignCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<WELTEZASingleSignCompletedEventArgs> handler2;
-                EventHandler<WELTEZASingleSignCompletedEventArgs> welteZaSingleSignCompleted = this.aayy;
-                do
-                {
-                    handler2 = welteZaSingleSignCompleted;
-                    EventHandler<WELTEZASingleSignCompletedEventArgs> handler3 = (EventHandler<WELTEZASingleSignCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    welteZaSingleSignCompleted = Interlocked.CompareExchange<EventHandler<WELTEZASingleSignCompletedEventArgs>>(ref this.aayy, handler3, handler2);
-                }
-                while (welteZaSingleSignCompleted != handler2);
-            }
-        }
+        
+        public event System.EventHandler<CheckConnCompletedEventArgs> CheckConnCompleted;
+        
+        public event System.EventHandler<DownloadPdfZipCompletedEventArgs> DownloadPdfZipCompleted;
+        
+        public event System.EventHandler<WELTEZASingleSignCompletedEventArgs> WELTEZASingleSignCompleted;
 
         /// <summary>
         /// Same lock-free subscription loop. This event and OptionHistoryBaseCompleted share an
@@ -442,130 +305,14 @@ namespace FenraTo.AddonProxy
                 while (optionHistoryBaseCompleted != handler2);
             }
         }
-
-        /// <summary>
-        /// Same compare-and-swap subscription pattern, over this event's own backing field.
-        /// </summary>
-        public event EventHandler<FiletoClszipCompletedEventArgs> FiletoClszipCompleted
-        {
-            add
-            {
-                EventHandler<FiletoClszipCompletedEventArgs> handler2;
-                EventHandler<FiletoClszipCompletedEventArgs> filetoClszipCompleted = this.aazb;
-                do
-                {
-                    handler2 = filetoClszipCompleted;
-                    EventHandler<FiletoClszipCompletedEventArgs> handler3 = (EventHandler<FiletoClszipCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    filetoClszipCompleted = Interlocked.CompareExchange<EventHandler<FiletoClszipCompletedEventArgs>>(ref this.aazb, handler3, handler2);
-                }
-                while (filetoClszipCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<FiletoClszipCompletedEventArgs> handler2;
-                EventHandler<FiletoClszipCompletedEventArgs> filetoClszipCompleted = this.aazb;
-                do
-                {
-                    handler2 = filetoClszipCompleted;
-                    EventHandler<FiletoClszipCompletedEventArgs> handler3 = (EventHandler<FiletoClszipCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    filetoClszipCompleted = Interlocked.CompareExchange<EventHandler<FiletoClszipCompletedEventArgs>>(ref this.aazb, handler3, handler2);
-                }
-                while (filetoClszipCompleted != handler2);
-            }
-        }
-
-        /// <summary>
-        /// Same lock-free subscription loop. Removing the last handler leaves the field null.
-        /// </summary>
-        public event EventHandler<LD_PayrequestCompletedEventArgs> LD_PayrequestCompleted
-        {
-            add
-            {
-                EventHandler<LD_PayrequestCompletedEventArgs> handler2;
-                EventHandler<LD_PayrequestCompletedEventArgs> lD_PayrequestCompleted = this.aazc;
-                do
-                {
-                    handler2 = lD_PayrequestCompleted;
-                    EventHandler<LD_PayrequestCompletedEventArgs> handler3 = (EventHandler<LD_PayrequestCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    lD_PayrequestCompleted = Interlocked.CompareExchange<EventHandler<LD_PayrequestCompletedEventArgs>>(ref this.aazc, handler3, handler2);
-                }
-                while (lD_PayrequestCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<LD_PayrequestCompletedEventArgs> handler2;
-                EventHandler<LD_PayrequestCompletedEventArgs> lD_PayrequestCompleted = this.aazc;
-                do
-                {
-                    handler2 = lD_PayrequestCompleted;
-                    EventHandler<LD_PayrequestCompletedEventArgs> handler3 = (EventHandler<LD_PayrequestCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    lD_PayrequestCompleted = Interlocked.CompareExchange<EventHandler<LD_PayrequestCompletedEventArgs>>(ref this.aazc, handler3, handler2);
-                }
-                while (lD_PayrequestCompleted != handler2);
-            }
-        }
-
-        /// <summary>
-        /// Same compare-and-swap subscription pattern, over this event's own backing field.
-        /// </summary>
-        public event EventHandler<LD_Payrequest_LoadedCompletedEventArgs> LD_Payrequest_LoadedCompleted
-        {
-            add
-            {
-                EventHandler<LD_Payrequest_LoadedCompletedEventArgs> handler2;
-                EventHandler<LD_Payrequest_LoadedCompletedEventArgs> lD_Payrequest_LoadedCompleted = this.aazd;
-                do
-                {
-                    handler2 = lD_Payrequest_LoadedCompleted;
-                    EventHandler<LD_Payrequest_LoadedCompletedEventArgs> handler3 = (EventHandler<LD_Payrequest_LoadedCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    lD_Payrequest_LoadedCompleted = Interlocked.CompareExchange<EventHandler<LD_Payrequest_LoadedCompletedEventArgs>>(ref this.aazd, handler3, handler2);
-                }
-                while (lD_Payrequest_LoadedCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<LD_Payrequest_LoadedCompletedEventArgs> handler2;
-                EventHandler<LD_Payrequest_LoadedCompletedEventArgs> lD_Payrequest_LoadedCompleted = this.aazd;
-                do
-                {
-                    handler2 = lD_Payrequest_LoadedCompleted;
-                    EventHandler<LD_Payrequest_LoadedCompletedEventArgs> handler3 = (EventHandler<LD_Payrequest_LoadedCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    lD_Payrequest_LoadedCompleted = Interlocked.CompareExchange<EventHandler<LD_Payrequest_LoadedCompletedEventArgs>>(ref this.aazd, handler3, handler2);
-                }
-                while (lD_Payrequest_LoadedCompleted != handler2);
-            }
-        }
-
-        /// <summary>
-        /// Same compare-and-swap subscription pattern, over this event's own backing field.
-        /// </summary>
-        public event EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs> LD_MELVATOR_Payrequest_LoadedCompleted
-        {
-            add
-            {
-                EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs> handler2;
-                EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs> lD_MELVATOR_Payrequest_LoadedCompleted = this.aaze;
-                do
-                {
-                    handler2 = lD_MELVATOR_Payrequest_LoadedCompleted;
-                    EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs> handler3 = (EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    lD_MELVATOR_Payrequest_LoadedCompleted = Interlocked.CompareExchange<EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs>>(ref this.aaze, handler3, handler2);
-                }
-                while (lD_MELVATOR_Payrequest_LoadedCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs> handler2;
-                EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs> lD_MELVATOR_Payrequest_LoadedCompleted = this.aaze;
-                do
-                {
-                    handler2 = lD_MELVATOR_Payrequest_LoadedCompleted;
-                    EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs> handler3 = (EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    lD_MELVATOR_Payrequest_LoadedCompleted = Interlocked.CompareExchange<EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs>>(ref this.aaze, handler3, handler2);
-                }
-                while (lD_MELVATOR_Payrequest_LoadedCompleted != handler2);
-            }
-        }
+        
+        public event System.EventHandler<FiletoClszipCompletedEventArgs> FiletoClszipCompleted;
+        
+        public event System.EventHandler<LD_PayrequestCompletedEventArgs> LD_PayrequestCompleted;
+        
+        public event System.EventHandler<LD_Payrequest_LoadedCompletedEventArgs> LD_Payrequest_LoadedCompleted;
+        
+        public event System.EventHandler<LD_MELVATOR_Payrequest_LoadedCompletedEventArgs> LD_MELVATOR_Payrequest_LoadedCompleted;
 
         /// <summary>
         /// Same lock-free subscription loop. This event and DuplClientChqNoCompleted share an
@@ -630,99 +377,12 @@ namespace FenraTo.AddonProxy
                 while (duplClientChqNoCompleted != handler2);
             }
         }
-
-        /// <summary>
-        /// Same compare-and-swap subscription pattern, over this event's own backing field.
-        /// </summary>
-        public event EventHandler<GetFirmDetailsCompletedEventArgs> GetFirmDetailsCompleted
-        {
-            add
-            {
-                EventHandler<GetFirmDetailsCompletedEventArgs> handler2;
-                EventHandler<GetFirmDetailsCompletedEventArgs> getFirmDetailsCompleted = this.aazh;
-                do
-                {
-                    handler2 = getFirmDetailsCompleted;
-                    EventHandler<GetFirmDetailsCompletedEventArgs> handler3 = (EventHandler<GetFirmDetailsCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    getFirmDetailsCompleted = Interlocked.CompareExchange<EventHandler<GetFirmDetailsCompletedEventArgs>>(ref this.aazh, handler3, handler2);
-                }
-                while (getFirmDetailsCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<GetFirmDetailsCompletedEventArgs> handler2;
-                EventHandler<GetFirmDetailsCompletedEventArgs> getFirmDetailsCompleted = this.aazh;
-                do
-                {
-                    handler2 = getFirmDetailsCompleted;
-                    EventHandler<GetFirmDetailsCompletedEventArgs> handler3 = (EventHandler<GetFirmDetailsCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    getFirmDetailsCompleted = Interlocked.CompareExchange<EventHandler<GetFirmDetailsCompletedEventArgs>>(ref this.aazh, handler3, handler2);
-                }
-                while (getFirmDetailsCompleted != handler2);
-            }
-        }
-
-        /// <summary>
-        /// Same compare-and-swap subscription pattern, over this event's own backing field.
-        /// </summary>
-        public event EventHandler<DownloadFileCompletedEventArgs> DownloadFileCompleted
-        {
-            add
-            {
-                EventHandler<DownloadFileCompletedEventArgs> handler2;
-                EventHandler<DownloadFileCompletedEventArgs> downloadFileCompleted = this.aazi;
-                do
-                {
-                    handler2 = downloadFileCompleted;
-                    EventHandler<DownloadFileCompletedEventArgs> handler3 = (EventHandler<DownloadFileCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    downloadFileCompleted = Interlocked.CompareExchange<EventHandler<DownloadFileCompletedEventArgs>>(ref this.aazi, handler3, handler2);
-                }
-                while (downloadFileCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<DownloadFileCompletedEventArgs> handler2;
-                EventHandler<DownloadFileCompletedEventArgs> downloadFileCompleted = this.aazi;
-                do
-                {
-                    handler2 = downloadFileCompleted;
-                    EventHandler<DownloadFileCompletedEventArgs> handler3 = (EventHandler<DownloadFileCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    downloadFileCompleted = Interlocked.CompareExchange<EventHandler<DownloadFileCompletedEventArgs>>(ref this.aazi, handler3, handler2);
-                }
-                while (downloadFileCompleted != handler2);
-            }
-        }
-
-        /// <summary>
-        /// Same compare-and-swap subscription pattern, over this event's own backing field.
-        /// </summary>
-        public event EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs> GetCTCLTemplateMasterRecordsCompleted
-        {
-            add
-            {
-                EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs> handler2;
-                EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs> getCTCLTemplateMasterRecordsCompleted = this.aazj;
-                do
-                {
-                    handler2 = getCTCLTemplateMasterRecordsCompleted;
-                    EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs> handler3 = (EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    getCTCLTemplateMasterRecordsCompleted = Interlocked.CompareExchange<EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs>>(ref this.aazj, handler3, handler2);
-                }
-                while (getCTCLTemplateMasterRecordsCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs> handler2;
-                EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs> getCTCLTemplateMasterRecordsCompleted = this.aazj;
-                do
-                {
-                    handler2 = getCTCLTemplateMasterRecordsCompleted;
-                    EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs> handler3 = (EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    getCTCLTemplateMasterRecordsCompleted = Interlocked.CompareExchange<EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs>>(ref this.aazj, handler3, handler2);
-                }
-                while (getCTCLTemplateMasterRecordsCompleted != handler2);
-            }
-        }
+        
+        public event System.EventHandler<GetFirmDetailsCompletedEventArgs> GetFirmDetailsCompleted;
+        
+        public event System.EventHandler<DownloadFileCompletedEventArgs> DownloadFileCompleted;
+        
+        public event System.EventHandler<GetCTCLTemplateMasterRecordsCompletedEventArgs> GetCTCLTemplateMasterRecordsCompleted;
 
         /// <summary>
         /// Arguments pass positionally to the service contract. The order here, including toGridVal

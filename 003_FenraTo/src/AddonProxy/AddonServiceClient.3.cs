@@ -39,123 +39,49 @@ namespace FenraTo.AddonProxy {
                 current = System.Threading.Interlocked.CompareExchange(ref slot, reduced, previous);
             } while (current != previous);
         }
-
-        /// <summary>
-        /// Every event below follows this pattern: each has its own backing field and shares the
-        /// atomic add and remove helpers, so subscribing or unsubscribing is safe from any thread.
-        /// </summary>
-        public event System.EventHandler<GetCTCLTemplateMasterGridCompletedEventArgs> GetCTCLTemplateMasterGridCompleted {
-            add { AddHandler(ref this.aazk, value); }
-            remove { RemoveHandler(ref this.aazk, value); }
-        }
-
-        public event System.EventHandler<getCTCLTemplateInstrumentDetailCompletedEventArgs> getCTCLTemplateInstrumentDetailCompleted {
-            add { AddHandler(ref this.aazl, value); }
-            remove { RemoveHandler(ref this.aazl, value); }
-        }
-
-        public event System.EventHandler<getCTCLTemplateMasterSaveCompletedEventArgs> getCTCLTemplateMasterSaveCompleted {
-            add { AddHandler(ref this.aazm, value); }
-            remove { RemoveHandler(ref this.aazm, value); }
-        }
-
-        public event System.EventHandler<LoadEquateDataCompletedEventArgs> LoadEquateDataCompleted {
-            add { AddHandler(ref this.aazn, value); }
-            remove { RemoveHandler(ref this.aazn, value); }
-        }
-
-        public event System.EventHandler<LoadExpiryDateCompletedEventArgs> LoadExpiryDateCompleted {
-            add { AddHandler(ref this.aazo, value); }
-            remove { RemoveHandler(ref this.aazo, value); }
-        }
-
-        public event System.EventHandler<fillBuySellCompletedEventArgs> fillBuySellCompleted {
-            add { AddHandler(ref this.aazp, value); }
-            remove { RemoveHandler(ref this.aazp, value); }
-        }
-
-        public event System.EventHandler<UpdateInstruTempDetailsCompletedEventArgs> UpdateInstruTempDetailsCompleted {
-            add { AddHandler(ref this.aazq, value); }
-            remove { RemoveHandler(ref this.aazq, value); }
-        }
-
-        public event System.EventHandler<GetDataValidationCompletedEventArgs> GetDataValidationCompleted {
-            add { AddHandler(ref this.aazr, value); }
-            remove { RemoveHandler(ref this.aazr, value); }
-        }
-
-        public event System.EventHandler<GetGlobalOffsetMasterCompletedEventArgs> GetGlobalOffsetMasterCompleted {
-            add { AddHandler(ref this.aazs, value); }
-            remove { RemoveHandler(ref this.aazs, value); }
-        }
-
-        public event System.EventHandler<UpdateGlobalOffsetMasterCompletedEventArgs> UpdateGlobalOffsetMasterCompleted {
-            add { AddHandler(ref this.aazt, value); }
-            remove { RemoveHandler(ref this.aazt, value); }
-        }
-
-        public event System.EventHandler<getGlobalOffsetAccCriteriaCompletedEventArgs> getGlobalOffsetAccCriteriaCompleted {
-            add { AddHandler(ref this.aazu, value); }
-            remove { RemoveHandler(ref this.aazu, value); }
-        }
-
-        public event System.EventHandler<getOffSetAccDetailsCompletedEventArgs> getOffSetAccDetailsCompleted {
-            add { AddHandler(ref this.aazv, value); }
-            remove { RemoveHandler(ref this.aazv, value); }
-        }
-
-        public event System.EventHandler<GetOffSetDrCrDetailsCompletedEventArgs> GetOffSetDrCrDetailsCompleted {
-            add { AddHandler(ref this.aazw, value); }
-            remove { RemoveHandler(ref this.aazw, value); }
-        }
-
-        public event System.EventHandler<SendSMSCompletedEventArgs> SendSMSCompleted {
-            add { AddHandler(ref this.aazx, value); }
-            remove { RemoveHandler(ref this.aazx, value); }
-        }
-
-        public event System.EventHandler<getWritoffBalCompletedEventArgs> getWritoffBalCompleted {
-            add { AddHandler(ref this.aazy, value); }
-            remove { RemoveHandler(ref this.aazy, value); }
-        }
-
-        public event System.EventHandler<ExProcWriteOffCompletedEventArgs> ExProcWriteOffCompleted {
-            add { AddHandler(ref this.aazz, value); }
-            remove { RemoveHandler(ref this.aazz, value); }
-        }
-
-        public event System.EventHandler<getClientlisttableCompletedEventArgs> getClientlisttableCompleted {
-            add { AddHandler(ref this.abaa, value); }
-            remove { RemoveHandler(ref this.abaa, value); }
-        }
-
-        public event System.EventHandler<GetOffSetDetailsCompletedEventArgs> GetOffSetDetailsCompleted {
-            add { AddHandler(ref this.abab, value); }
-            remove { RemoveHandler(ref this.abab, value); }
-        }
-
-        public event System.EventHandler<ClientDatatableCompletedEventArgs> ClientDatatableCompleted {
-            add { AddHandler(ref this.abac, value); }
-            remove { RemoveHandler(ref this.abac, value); }
-        }
-
-        public event System.EventHandler<OffsetdrcrexeprCompletedEventArgs> OffsetdrcrexeprCompleted {
-            add { AddHandler(ref this.abad, value); }
-            remove { RemoveHandler(ref this.abad, value); }
-        }
-
-        /// <summary>
-        /// This completion reports only success, error or cancellation through the base
-        /// AsyncCompletedEventArgs, with no result payload.
-        /// </summary>
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> UserConfigCompleted {
-            add { AddHandler(ref this.abae, value); }
-            remove { RemoveHandler(ref this.abae, value); }
-        }
-
-        public event System.EventHandler<getUserConfigDetailsCompletedEventArgs> getUserConfigDetailsCompleted {
-            add { AddHandler(ref this.abaf, value); }
-            remove { RemoveHandler(ref this.abaf, value); }
-        }
+        
+        public event System.EventHandler<GetCTCLTemplateMasterGridCompletedEventArgs> GetCTCLTemplateMasterGridCompleted;
+        
+        public event System.EventHandler<getCTCLTemplateInstrumentDetailCompletedEventArgs> getCTCLTemplateInstrumentDetailCompleted;
+        
+        public event System.EventHandler<getCTCLTemplateMasterSaveCompletedEventArgs> getCTCLTemplateMasterSaveCompleted;
+        
+        public event System.EventHandler<LoadEquateDataCompletedEventArgs> LoadEquateDataCompleted;
+        
+        public event System.EventHandler<LoadExpiryDateCompletedEventArgs> LoadExpiryDateCompleted;
+        
+        public event System.EventHandler<fillBuySellCompletedEventArgs> fillBuySellCompleted;
+        
+        public event System.EventHandler<UpdateInstruTempDetailsCompletedEventArgs> UpdateInstruTempDetailsCompleted;
+        
+        public event System.EventHandler<GetDataValidationCompletedEventArgs> GetDataValidationCompleted;
+        
+        public event System.EventHandler<GetGlobalOffsetMasterCompletedEventArgs> GetGlobalOffsetMasterCompleted;
+        
+        public event System.EventHandler<UpdateGlobalOffsetMasterCompletedEventArgs> UpdateGlobalOffsetMasterCompleted;
+        
+        public event System.EventHandler<getGlobalOffsetAccCriteriaCompletedEventArgs> getGlobalOffsetAccCriteriaCompleted;
+        
+        public event System.EventHandler<getOffSetAccDetailsCompletedEventArgs> getOffSetAccDetailsCompleted;
+        
+        public event System.EventHandler<GetOffSetDrCrDetailsCompletedEventArgs> GetOffSetDrCrDetailsCompleted;
+        
+        public event System.EventHandler<SendSMSCompletedEventArgs> SendSMSCompleted;
+        
+        public event System.EventHandler<getWritoffBalCompletedEventArgs> getWritoffBalCompleted;
+        
+        public event System.EventHandler<ExProcWriteOffCompletedEventArgs> ExProcWriteOffCompleted;
+        
+        public event System.EventHandler<getClientlisttableCompletedEventArgs> getClientlisttableCompleted;
+        
+        public event System.EventHandler<GetOffSetDetailsCompletedEventArgs> GetOffSetDetailsCompleted;
+        
+        public event System.EventHandler<ClientDatatableCompletedEventArgs> ClientDatatableCompleted;
+        
+        public event System.EventHandler<OffsetdrcrexeprCompletedEventArgs> OffsetdrcrexeprCompleted;
+        
+        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> UserConfigCompleted;
+        
+        public event System.EventHandler<getUserConfigDetailsCompletedEventArgs> getUserConfigDetailsCompleted;
     }
 }

@@ -354,33 +354,12 @@ namespace FenraTo.MainReportProxy {
                 } while ((inst != newInst));
             }
         }
-        
+
         /// <summary>
-        /// Occurs when the Margincsvexport operation completes.
+        /// Raised on the dispatcher thread. Results carries two entries: the zip result at index 0
+        /// and the csv file name at index 1.
         /// </summary>
-        public event System.EventHandler<MargincsvexportCompletedEventArgs> MargincsvexportCompleted {
-            // Reading the field is the only work done before the loop, and everything after it is
-            // local until the exchange. No other shared state is touched, so the accessor never
-            // needs a lock.
-            add {
-                System.EventHandler<MargincsvexportCompletedEventArgs> inst = this.absn;
-                System.EventHandler<MargincsvexportCompletedEventArgs> newInst;
-                do {
-                    newInst = inst;
-                    System.EventHandler<MargincsvexportCompletedEventArgs> composed = ((System.EventHandler<MargincsvexportCompletedEventArgs>)(System.Delegate.Combine(newInst, value)));
-                    inst = System.Threading.Interlocked.CompareExchange(ref this.absn, composed, newInst);
-                } while ((inst != newInst));
-            }
-            remove {
-                System.EventHandler<MargincsvexportCompletedEventArgs> inst = this.absn;
-                System.EventHandler<MargincsvexportCompletedEventArgs> newInst;
-                do {
-                    newInst = inst;
-                    System.EventHandler<MargincsvexportCompletedEventArgs> composed = ((System.EventHandler<MargincsvexportCompletedEventArgs>)(System.Delegate.Remove(newInst, value)));
-                    inst = System.Threading.Interlocked.CompareExchange(ref this.absn, composed, newInst);
-                } while ((inst != newInst));
-            }
-        }
+        public event EventHandler<MargincsvexportCompletedEventArgs> MargincsvexportCompleted;
         
         /// <summary>
         /// Occurs when the GetMarginEmailDetails operation completes.
@@ -408,83 +387,24 @@ namespace FenraTo.MainReportProxy {
                 } while ((inst != newInst));
             }
         }
-        
+
         /// <summary>
-        /// Occurs when the MarginClientList operation completes.
+        /// Raised on the dispatcher thread with the zip result at Results[0].
         /// </summary>
-        public event System.EventHandler<MarginClientListCompletedEventArgs> MarginClientListCompleted {
-            // The same handler may be attached to several of these events if its signature fits
-            // each args type. It must then be removed from each event separately.
-            add {
-                System.EventHandler<MarginClientListCompletedEventArgs> inst = this.absp;
-                System.EventHandler<MarginClientListCompletedEventArgs> newInst;
-                do {
-                    newInst = inst;
-                    System.EventHandler<MarginClientListCompletedEventArgs> composed = ((System.EventHandler<MarginClientListCompletedEventArgs>)(System.Delegate.Combine(newInst, value)));
-                    inst = System.Threading.Interlocked.CompareExchange(ref this.absp, composed, newInst);
-                } while ((inst != newInst));
-            }
-            remove {
-                System.EventHandler<MarginClientListCompletedEventArgs> inst = this.absp;
-                System.EventHandler<MarginClientListCompletedEventArgs> newInst;
-                do {
-                    newInst = inst;
-                    System.EventHandler<MarginClientListCompletedEventArgs> composed = ((System.EventHandler<MarginClientListCompletedEventArgs>)(System.Delegate.Remove(newInst, value)));
-                    inst = System.Threading.Interlocked.CompareExchange(ref this.absp, composed, newInst);
-                } while ((inst != newInst));
-            }
-        }
-        
+        public event EventHandler<MarginClientListCompletedEventArgs> MarginClientListCompleted;
+
+        public event EventHandler<MarginclientdigitallistCompletedEventArgs> MarginclientdigitallistCompleted;
+
+
+
+
+
+
+
         /// <summary>
-        /// Occurs when the Marginclientdigitallist operation completes.
+        /// Results holds the zip result at index 0 and the download location at index 1. Handlers
+        /// read them by position, so the order of the array built below must not change.
         /// </summary>
-        public event System.EventHandler<MarginclientdigitallistCompletedEventArgs> MarginclientdigitallistCompleted {
-            // Event accessors here never throw for duplicate or missing handlers. Bookkeeping
-            // mistakes show up only as extra or missing callbacks.
-            add {
-                System.EventHandler<MarginclientdigitallistCompletedEventArgs> inst = this.absq;
-                System.EventHandler<MarginclientdigitallistCompletedEventArgs> newInst;
-                do {
-                    newInst = inst;
-                    System.EventHandler<MarginclientdigitallistCompletedEventArgs> composed = ((System.EventHandler<MarginclientdigitallistCompletedEventArgs>)(System.Delegate.Combine(newInst, value)));
-                    inst = System.Threading.Interlocked.CompareExchange(ref this.absq, composed, newInst);
-                } while ((inst != newInst));
-            }
-            remove {
-                System.EventHandler<MarginclientdigitallistCompletedEventArgs> inst = this.absq;
-                System.EventHandler<MarginclientdigitallistCompletedEventArgs> newInst;
-                do {
-                    newInst = inst;
-                    System.EventHandler<MarginclientdigitallistCompletedEventArgs> composed = ((System.EventHandler<MarginclientdigitallistCompletedEventArgs>)(System.Delegate.Remove(newInst, value)));
-                    inst = System.Threading.Interlocked.CompareExchange(ref this.absq, composed, newInst);
-                } while ((inst != newInst));
-            }
-        }
-        
-        /// <summary>
-        /// Occurs when the MarginStatusDeclarationDet operation completes.
-        /// </summary>
-        public event System.EventHandler<MarginStatusDeclarationDetCompletedEventArgs> MarginStatusDeclarationDetCompleted {
-            // The loop condition compares references. Two different lists holding the same
-            // handlers still count as a change, and the loop retries.
-            add {
-                System.EventHandler<MarginStatusDeclarationDetCompletedEventArgs> inst = this.absr;
-                System.EventHandler<MarginStatusDeclarationDetCompletedEventArgs> newInst;
-                do {
-                    newInst = inst;
-                    System.EventHandler<MarginStatusDeclarationDetCompletedEventArgs> composed = ((System.EventHandler<MarginStatusDeclarationDetCompletedEventArgs>)(System.Delegate.Combine(newInst, value)));
-                    inst = System.Threading.Interlocked.CompareExchange(ref this.absr, composed, newInst);
-                } while ((inst != newInst));
-            }
-            remove {
-                System.EventHandler<MarginStatusDeclarationDetCompletedEventArgs> inst = this.absr;
-                System.EventHandler<MarginStatusDeclarationDetCompletedEventArgs> newInst;
-                do {
-                    newInst = inst;
-                    System.EventHandler<MarginStatusDeclarationDetCompletedEventArgs> composed = ((System.EventHandler<MarginStatusDeclarationDetCompletedEventArgs>)(System.Delegate.Remove(newInst, value)));
-                    inst = System.Threading.Interlocked.CompareExchange(ref this.absr, composed, newInst);
-                } while ((inst != newInst));
-            }
-        }
+        public event EventHandler<MarginStatusDeclarationDetCompletedEventArgs> MarginStatusDeclarationDetCompleted;
     }
 }

@@ -3,168 +3,21 @@ namespace FenraTo.MasterProxy {
     
     
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraTo.MasterProxy.MasterService>, FenraTo.MasterProxy.MasterService {
-        
-        /// <summary>
-        /// Subscribing and unsubscribing here use a lock-free compare-and-swap loop on the backing
-        /// field acod instead of a lock. Delegates are immutable, so every change builds a new
-        /// invocation list and publishes it only if no other thread replaced the field in the
-        /// meantime. Readers that copied the old list keep a consistent snapshot.
-        /// </summary>
-        public event System.EventHandler<getGenOptIICompletedEventArgs> getGenOptIICompleted {
-            add {
-                System.EventHandler<getGenOptIICompletedEventArgs> getGenOptIICompleted2;
-                // The current list is read once before the loop. Each later pass takes its
-                // starting value from what CompareExchange returned, so the field is not read
-                // again here.
-                System.EventHandler<getGenOptIICompletedEventArgs> getGenOptIICompleted3 = this.acod;
-                do {
-                    // Remember the exact instance the new list is built from. The swap below
-                    // succeeds only if the field still holds this same reference.
-                    getGenOptIICompleted2 = getGenOptIICompleted3;
-                    // Delegate.Combine returns the other operand when one side is null. Adding to
-                    // an empty event yields just the new handler, and adding a null handler leaves
-                    // the list unchanged. Adding the same handler twice keeps both entries, so it
-                    // is invoked twice per completion.
-                    var getGenOptIICompleted4 = ((System.EventHandler<getGenOptIICompletedEventArgs>)(System.Delegate.Combine(getGenOptIICompleted2, value)));
-                    // CompareExchange writes the new list only if acod still equals the snapshot,
-                    // comparing references, and always returns the value it found. If another
-                    // thread subscribed or unsubscribed first, the returned value differs and the
-                    // loop retries on that newer list, so no concurrent change is lost.
-                    getGenOptIICompleted3 = System.Threading.Interlocked.CompareExchange(ref this.acod, getGenOptIICompleted4, getGenOptIICompleted2);
-                } while ((getGenOptIICompleted3 != getGenOptIICompleted2));
-            }
-            // Removal mirrors the add accessor. It uses the same field and the same retry rule, so
-            // add and remove on different threads cannot overwrite each other.
-            remove {
-                System.EventHandler<getGenOptIICompletedEventArgs> getGenOptIICompleted2;
-                // Read once, as in add. Retries continue from the value CompareExchange returns.
-                System.EventHandler<getGenOptIICompletedEventArgs> getGenOptIICompleted3 = this.acod;
-                do {
-                    getGenOptIICompleted2 = getGenOptIICompleted3;
-                    // Delegate.Remove drops only the last matching occurrence. A handler added
-                    // twice needs two removals. Removing a handler that is not in the list, or a
-                    // null handler, returns the list unchanged. Removing the only entry yields
-                    // null, so the event becomes empty again.
-                    var getGenOptIICompleted4 = ((System.EventHandler<getGenOptIICompletedEventArgs>)(System.Delegate.Remove(getGenOptIICompleted2, value)));
-                    // The swap is tried even when Remove changed nothing. It then writes back the
-                    // same reference, succeeds, and the loop exits.
-                    getGenOptIICompleted3 = System.Threading.Interlocked.CompareExchange(ref this.acod, getGenOptIICompleted4, getGenOptIICompleted2);
-                } while ((getGenOptIICompleted3 != getGenOptIICompleted2));
-            }
-        }
-        
-        /// <summary>
-        /// Same lock-free accessor pattern, backed by acoe. Each event owns its own field, so a
-        /// retry on one event never waits on another.
-        /// </summary>
-        public event System.EventHandler<getGenOptIIICompletedEventArgs> getGenOptIIICompleted {
-            add {
-                System.EventHandler<getGenOptIIICompletedEventArgs> getGenOptIIICompleted2;
-                // Snapshot of acoe that the first pass builds on.
-                System.EventHandler<getGenOptIIICompletedEventArgs> getGenOptIIICompleted3 = this.acoe;
-                do {
-                    getGenOptIIICompleted2 = getGenOptIIICompleted3;
-                    var getGenOptIIICompleted4 = ((System.EventHandler<getGenOptIIICompletedEventArgs>)(System.Delegate.Combine(getGenOptIIICompleted2, value)));
-                    // Retries until acoe still equals the snapshot the combined list was built
-                    // from.
-                    getGenOptIIICompleted3 = System.Threading.Interlocked.CompareExchange(ref this.acoe, getGenOptIIICompleted4, getGenOptIIICompleted2);
-                } while ((getGenOptIIICompleted3 != getGenOptIIICompleted2));
-            }
-            remove {
-                System.EventHandler<getGenOptIIICompletedEventArgs> getGenOptIIICompleted2;
-                System.EventHandler<getGenOptIIICompletedEventArgs> getGenOptIIICompleted3 = this.acoe;
-                do {
-                    getGenOptIIICompleted2 = getGenOptIIICompleted3;
-                    var getGenOptIIICompleted4 = ((System.EventHandler<getGenOptIIICompletedEventArgs>)(System.Delegate.Remove(getGenOptIIICompleted2, value)));
-                    // A failed swap leaves acoe untouched and repeats the removal against the list
-                    // another thread published.
-                    getGenOptIIICompleted3 = System.Threading.Interlocked.CompareExchange(ref this.acoe, getGenOptIIICompleted4, getGenOptIIICompleted2);
-                } while ((getGenOptIIICompleted3 != getGenOptIIICompleted2));
-            }
-        }
-        
-        /// <summary>
-        /// Lock-free add and remove over acof. The field must be changed only through these
-        /// accessors, or the compare-and-swap could discard a direct write.
-        /// </summary>
-        public event System.EventHandler<getGenOptIVCompletedEventArgs> getGenOptIVCompleted {
-            add {
-                System.EventHandler<getGenOptIVCompletedEventArgs> getGenOptIVCompleted2;
-                System.EventHandler<getGenOptIVCompletedEventArgs> getGenOptIVCompleted3 = this.acof;
-                do {
-                    getGenOptIVCompleted2 = getGenOptIVCompleted3;
-                    var getGenOptIVCompleted4 = ((System.EventHandler<getGenOptIVCompletedEventArgs>)(System.Delegate.Combine(getGenOptIVCompleted2, value)));
-                    // Publishes the combined list only if acof is unchanged since the snapshot.
-                    getGenOptIVCompleted3 = System.Threading.Interlocked.CompareExchange(ref this.acof, getGenOptIVCompleted4, getGenOptIVCompleted2);
-                } while ((getGenOptIVCompleted3 != getGenOptIVCompleted2));
-            }
-            remove {
-                System.EventHandler<getGenOptIVCompletedEventArgs> getGenOptIVCompleted2;
-                System.EventHandler<getGenOptIVCompletedEventArgs> getGenOptIVCompleted3 = this.acof;
-                do {
-                    getGenOptIVCompleted2 = getGenOptIVCompleted3;
-                    var getGenOptIVCompleted4 = ((System.EventHandler<getGenOptIVCompletedEventArgs>)(System.Delegate.Remove(getGenOptIVCompleted2, value)));
-                    // Same retry rule for removal. The loop ends once the swap sees the expected
-                    // reference.
-                    getGenOptIVCompleted3 = System.Threading.Interlocked.CompareExchange(ref this.acof, getGenOptIVCompleted4, getGenOptIVCompleted2);
-                } while ((getGenOptIVCompleted3 != getGenOptIVCompleted2));
-            }
-        }
-        
-        /// <summary>
-        /// Backed by acog, with the same combine and retry rules as the events above.
-        /// </summary>
-        public event System.EventHandler<getGenOptVCompletedEventArgs> getGenOptVCompleted {
-            add {
-                System.EventHandler<getGenOptVCompletedEventArgs> getGenOptVCompleted2;
-                System.EventHandler<getGenOptVCompletedEventArgs> getGenOptVCompleted3 = this.acog;
-                do {
-                    getGenOptVCompleted2 = getGenOptVCompleted3;
-                    var getGenOptVCompleted4 = ((System.EventHandler<getGenOptVCompletedEventArgs>)(System.Delegate.Combine(getGenOptVCompleted2, value)));
-                    // Reference comparison of the snapshot against acog. A list with equal
-                    // contents but a different instance still forces a retry.
-                    getGenOptVCompleted3 = System.Threading.Interlocked.CompareExchange(ref this.acog, getGenOptVCompleted4, getGenOptVCompleted2);
-                } while ((getGenOptVCompleted3 != getGenOptVCompleted2));
-            }
-            remove {
-                System.EventHandler<getGenOptVCompletedEventArgs> getGenOptVCompleted2;
-                System.EventHandler<getGenOptVCompletedEventArgs> getGenOptVCompleted3 = this.acog;
-                do {
-                    getGenOptVCompleted2 = getGenOptVCompleted3;
-                    var getGenOptVCompleted4 = ((System.EventHandler<getGenOptVCompletedEventArgs>)(System.Delegate.Remove(getGenOptVCompleted2, value)));
-                    // Removal yields null once the last handler is gone, so code that raises this
-                    // event has to check for null first.
-                    getGenOptVCompleted3 = System.Threading.Interlocked.CompareExchange(ref this.acog, getGenOptVCompleted4, getGenOptVCompleted2);
-                } while ((getGenOptVCompleted3 != getGenOptVCompleted2));
-            }
-        }
-        
-        /// <summary>
-        /// Backed by acoh, using the same compare-and-swap accessors.
-        /// </summary>
-        public event System.EventHandler<getGenOptVICompletedEventArgs> getGenOptVICompleted {
-            add {
-                System.EventHandler<getGenOptVICompletedEventArgs> getGenOptVICompleted2;
-                System.EventHandler<getGenOptVICompletedEventArgs> getGenOptVICompleted3 = this.acoh;
-                do {
-                    getGenOptVICompleted2 = getGenOptVICompleted3;
-                    var getGenOptVICompleted4 = ((System.EventHandler<getGenOptVICompletedEventArgs>)(System.Delegate.Combine(getGenOptVICompleted2, value)));
-                    // Retries until acoh still holds the snapshot.
-                    getGenOptVICompleted3 = System.Threading.Interlocked.CompareExchange(ref this.acoh, getGenOptVICompleted4, getGenOptVICompleted2);
-                } while ((getGenOptVICompleted3 != getGenOptVICompleted2));
-            }
-            remove {
-                System.EventHandler<getGenOptVICompletedEventArgs> getGenOptVICompleted2;
-                System.EventHandler<getGenOptVICompletedEventArgs> getGenOptVICompleted3 = this.acoh;
-                do {
-                    getGenOptVICompleted2 = getGenOptVICompleted3;
-                    var getGenOptVICompleted4 = ((System.EventHandler<getGenOptVICompletedEventArgs>)(System.Delegate.Remove(getGenOptVICompleted2, value)));
-                    // Removing a handler that was never added returns the snapshot itself, so the
-                    // swap succeeds at once.
-                    getGenOptVICompleted3 = System.Threading.Interlocked.CompareExchange(ref this.acoh, getGenOptVICompleted4, getGenOptVICompleted2);
-                } while ((getGenOptVICompleted3 != getGenOptVICompleted2));
-            }
-        }
+
+        /// <remarks/>
+        public event System.EventHandler<getGenOptIICompletedEventArgs> getGenOptIICompleted;
+
+        /// <remarks/>
+        public event System.EventHandler<getGenOptIIICompletedEventArgs> getGenOptIIICompleted;
+
+        /// <remarks/>
+        public event System.EventHandler<getGenOptIVCompletedEventArgs> getGenOptIVCompleted;
+
+        /// <remarks/>
+        public event System.EventHandler<getGenOptVCompletedEventArgs> getGenOptVCompleted;
+
+        /// <remarks/>
+        public event System.EventHandler<getGenOptVICompletedEventArgs> getGenOptVICompleted;
         
         /// <summary>
         /// Completion notices for reference details, kept in acoi through the same lock-free

@@ -633,136 +633,19 @@ namespace FenraTo.MasterProxy
 				while (eventHandler != eventHandler2);
 			}
 		}
+        /// <summary>
+        /// Raised on the UI thread once getcommodityDetAsync has finished, carrying the result or
+        /// the captured exception.
+        /// </summary>
+        public event System.EventHandler<getcommodityDetCompletedEventArgs> getcommodityDetCompleted;
 
-		/// <summary>
-		/// This event uses the same pattern, with acsk as its backing field.
-		/// </summary>
-		public event EventHandler<getcommodityDetCompletedEventArgs> getcommodityDetCompleted
-		{
-			add
-			{
-				EventHandler<getcommodityDetCompletedEventArgs> eventHandler = this.acsk;
-				EventHandler<getcommodityDetCompletedEventArgs> eventHandler2;
-				do
-				{
-					eventHandler2 = eventHandler;
-					EventHandler<getcommodityDetCompletedEventArgs> value2 = (EventHandler<getcommodityDetCompletedEventArgs>)Delegate.Combine(eventHandler2, value);
-					eventHandler = Interlocked.CompareExchange<EventHandler<getcommodityDetCompletedEventArgs>>(ref this.acsk, value2, eventHandler2);
-				}
-				while (eventHandler != eventHandler2);
-			}
-			remove
-			{
-				EventHandler<getcommodityDetCompletedEventArgs> eventHandler = this.acsk;
-				EventHandler<getcommodityDetCompletedEventArgs> eventHandler2;
-				do
-				{
-					eventHandler2 = eventHandler;
-					EventHandler<getcommodityDetCompletedEventArgs> value2 = (EventHandler<getcommodityDetCompletedEventArgs>)Delegate.Remove(eventHandler2, value);
-					eventHandler = Interlocked.CompareExchange<EventHandler<getcommodityDetCompletedEventArgs>>(ref this.acsk, value2, eventHandler2);
-				}
-				while (eventHandler != eventHandler2);
-			}
-		}
 
-		/// <summary>
-		/// This event uses the same pattern, with acsl as its backing field.
-		/// </summary>
-		public event EventHandler<InsertUpdateComDetCompletedEventArgs> InsertUpdateComDetCompleted
-		{
-			add
-			{
-				EventHandler<InsertUpdateComDetCompletedEventArgs> eventHandler = this.acsl;
-				EventHandler<InsertUpdateComDetCompletedEventArgs> eventHandler2;
-				do
-				{
-					eventHandler2 = eventHandler;
-					EventHandler<InsertUpdateComDetCompletedEventArgs> value2 = (EventHandler<InsertUpdateComDetCompletedEventArgs>)Delegate.Combine(eventHandler2, value);
-					eventHandler = Interlocked.CompareExchange<EventHandler<InsertUpdateComDetCompletedEventArgs>>(ref this.acsl, value2, eventHandler2);
-				}
-				while (eventHandler != eventHandler2);
-			}
-			remove
-			{
-				EventHandler<InsertUpdateComDetCompletedEventArgs> eventHandler = this.acsl;
-				EventHandler<InsertUpdateComDetCompletedEventArgs> eventHandler2;
-				do
-				{
-					eventHandler2 = eventHandler;
-					EventHandler<InsertUpdateComDetCompletedEventArgs> value2 = (EventHandler<InsertUpdateComDetCompletedEventArgs>)Delegate.Remove(eventHandler2, value);
-					eventHandler = Interlocked.CompareExchange<EventHandler<InsertUpdateComDetCompletedEventArgs>>(ref this.acsl, value2, eventHandler2);
-				}
-				while (eventHandler != eventHandler2);
-			}
-		}
+        public event System.EventHandler<InsertUpdateComDetCompletedEventArgs> InsertUpdateComDetCompleted;
 
-		/// <summary>
-		/// This event uses the same pattern, with acsm as its backing field.
-		/// </summary>
-		public event EventHandler<getStateWiseStampCompletedEventArgs> getStateWiseStampCompleted
-		{
-			add
-			{
-				EventHandler<getStateWiseStampCompletedEventArgs> eventHandler = this.acsm;
-				EventHandler<getStateWiseStampCompletedEventArgs> eventHandler2;
-				do
-				{
-					eventHandler2 = eventHandler;
-					EventHandler<getStateWiseStampCompletedEventArgs> value2 = (EventHandler<getStateWiseStampCompletedEventArgs>)Delegate.Combine(eventHandler2, value);
-					eventHandler = Interlocked.CompareExchange<EventHandler<getStateWiseStampCompletedEventArgs>>(ref this.acsm, value2, eventHandler2);
-				}
-				while (eventHandler != eventHandler2);
-			}
-			remove
-			{
-				EventHandler<getStateWiseStampCompletedEventArgs> eventHandler = this.acsm;
-				EventHandler<getStateWiseStampCompletedEventArgs> eventHandler2;
-				do
-				{
-					eventHandler2 = eventHandler;
-					EventHandler<getStateWiseStampCompletedEventArgs> value2 = (EventHandler<getStateWiseStampCompletedEventArgs>)Delegate.Remove(eventHandler2, value);
-					eventHandler = Interlocked.CompareExchange<EventHandler<getStateWiseStampCompletedEventArgs>>(ref this.acsm, value2, eventHandler2);
-				}
-				while (eventHandler != eventHandler2);
-			}
-		}
 
-		/// <summary>
-		/// This event uses the same pattern, with acsn as its backing field. Each event must keep a
-		/// field of its own. If two events shared one, handlers of one event type would be combined
-		/// into the other's list, and the cast after Combine would fail when the delegate types
-		/// differ.
-		/// </summary>
-		public event EventHandler<SetStateWiseStampCompletedEventArgs> SetStateWiseStampCompleted
-		{
-			add
-			{
-				EventHandler<SetStateWiseStampCompletedEventArgs> eventHandler = this.acsn;
-				EventHandler<SetStateWiseStampCompletedEventArgs> eventHandler2;
-				do
-				{
-					eventHandler2 = eventHandler;
-					// The cast is needed because Combine returns the base Delegate type. It holds
-					// as long as the field only ever receives handlers of this event's type.
-					EventHandler<SetStateWiseStampCompletedEventArgs> value2 = (EventHandler<SetStateWiseStampCompletedEventArgs>)Delegate.Combine(eventHandler2, value);
-					eventHandler = Interlocked.CompareExchange<EventHandler<SetStateWiseStampCompletedEventArgs>>(ref this.acsn, value2, eventHandler2);
-				}
-				while (eventHandler != eventHandler2);
-			}
-			remove
-			{
-				EventHandler<SetStateWiseStampCompletedEventArgs> eventHandler = this.acsn;
-				EventHandler<SetStateWiseStampCompletedEventArgs> eventHandler2;
-				do
-				{
-					eventHandler2 = eventHandler;
-					// When the last handler is removed this produces null, and the event then has
-					// no subscribers.
-					EventHandler<SetStateWiseStampCompletedEventArgs> value2 = (EventHandler<SetStateWiseStampCompletedEventArgs>)Delegate.Remove(eventHandler2, value);
-					eventHandler = Interlocked.CompareExchange<EventHandler<SetStateWiseStampCompletedEventArgs>>(ref this.acsn, value2, eventHandler2);
-				}
-				while (eventHandler != eventHandler2);
-			}
-		}
+        public event System.EventHandler<getStateWiseStampCompletedEventArgs> getStateWiseStampCompleted;
+
+
+        public event System.EventHandler<SetStateWiseStampCompletedEventArgs> SetStateWiseStampCompleted;
 	}
 }

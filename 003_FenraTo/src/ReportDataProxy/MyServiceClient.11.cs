@@ -416,153 +416,16 @@ namespace FenraTo.ReportDataProxy {
                 }
             }
         }
-        
-        /// <summary>
-        /// Completion event for the client bill export, backed by adqa. The field names go on from
-        /// adpz to adqa, so they must not be renamed out of order with their events.
-        /// </summary>
-        public event System.EventHandler<ExportClientBillRptCompletedEventArgs> ExportClientBillRptCompleted {
-            add {
-                var eventHandler = adqa;
-                var updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqa, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqa;
-                    updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adqa;
-                var updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqa, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqa;
-                    updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for listing client bill data files, backed by adqb.
-        /// </summary>
-        public event System.EventHandler<GetClientBillDatFilesCompletedEventArgs> GetClientBillDatFilesCompleted {
-            add {
-                var eventHandler = adqb;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqb, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqb;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adqb;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqb, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqb;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for downloading a client bill data file, backed by adqc.
-        /// </summary>
-        public event System.EventHandler<GetClientBillDatDownloadCompletedEventArgs> GetClientBillDatDownloadCompleted {
-            add {
-                var eventHandler = adqc;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqc, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqc;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adqc;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqc, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqc;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for the client bill export list, backed by adqd.
-        /// </summary>
-        public event System.EventHandler<getClientBillExportListCompletedEventArgs> getClientBillExportListCompleted {
-            add {
-                var eventHandler = adqd;
-                var updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqd, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqd;
-                    updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adqd;
-                var updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqd, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqd;
-                    updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for the entire-bill client report, backed by adqe.
-        /// </summary>
-        public event System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs> GetClientBillEntireBillRptCompleted {
-            add {
-                var eventHandler = adqe;
-                var updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqe, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqe;
-                    updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adqe;
-                var updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqe, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqe;
-                    updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for the client bill text-mode report, backed by adqf. It is the last
-        /// event in this part of the class and follows the same add and remove loop.
-        /// </summary>
-        public event System.EventHandler<GetClientBillDosReportCompletedEventArgs> GetClientBillDosReportCompleted {
-            add {
-                var eventHandler = adqf;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqf, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqf;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            // As with the others, a handler left subscribed keeps its subscriber reachable for as
-            // long as this client lives, so screens should unsubscribe here when they close.
-            remove {
-                var eventHandler = adqf;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqf, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqf;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<ExportClientBillRptCompletedEventArgs> ExportClientBillRptCompleted;
+
+        public event System.EventHandler<GetClientBillDatFilesCompletedEventArgs> GetClientBillDatFilesCompleted;
+
+        public event System.EventHandler<GetClientBillDatDownloadCompletedEventArgs> GetClientBillDatDownloadCompleted;
+
+        public event System.EventHandler<getClientBillExportListCompletedEventArgs> getClientBillExportListCompleted;
+
+        public event System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs> GetClientBillEntireBillRptCompleted;
+
+        public event System.EventHandler<GetClientBillDosReportCompletedEventArgs> GetClientBillDosReportCompleted;
     }
 }

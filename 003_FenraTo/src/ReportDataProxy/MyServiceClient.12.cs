@@ -3,176 +3,18 @@ namespace FenraTo.ReportDataProxy {
     using System.ServiceModel;
 
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
-        
-        /// <summary>
-        /// Subscribing and unsubscribing never take a lock. Each accessor reads the backing field,
-        /// builds a new invocation list and publishes it only if no other thread changed the field
-        /// in the meantime; otherwise it rereads and tries again. Delegates are immutable, so a
-        /// thread raising the event on an older snapshot is never affected by a concurrent add or
-        /// remove.
-        /// </summary>
-        public event System.EventHandler<GetDosCTCLTerminalCompletedEventArgs> GetDosCTCLTerminalCompleted {
-            add {
-                System.EventHandler<GetDosCTCLTerminalCompletedEventArgs> current;
-                do {
-                    // Read the field once per attempt. The compare-exchange below checks against
-                    // this same snapshot, so a change by another thread after this read makes the
-                    // attempt fail and the loop runs again.
-                    current = this.adqg;
-                    System.EventHandler<GetDosCTCLTerminalCompletedEventArgs> updated;
-                    // Combine returns a new delegate and leaves current untouched, so a failed
-                    // attempt leaves nothing behind. If current is null the result is value
-                    // itself. If value is null the result is current, so the exchange succeeds
-                    // without changing anything. Adding the same handler twice puts it in the list
-                    // twice, and it then runs twice per completion.
-                    updated = ((System.EventHandler<GetDosCTCLTerminalCompletedEventArgs>)(System.Delegate.Combine(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<GetDosCTCLTerminalCompletedEventArgs>>(ref this.adqg, updated, current)) 
-                            == false));
-            }
-            // This is the mirror of add. The exchange publishes updated only while the field still
-            // holds the exact instance read into current; reference equality is the test, because
-            // two different lists can hold the same handlers.
-            remove {
-                System.EventHandler<GetDosCTCLTerminalCompletedEventArgs> current;
-                do {
-                    // A fresh snapshot is taken on each attempt. Reusing an old one would undo a
-                    // handler another thread had just added.
-                    current = this.adqg;
-                    System.EventHandler<GetDosCTCLTerminalCompletedEventArgs> updated;
-                    // Remove drops the last occurrence of value, so a handler added twice must be
-                    // removed twice. Removing a handler that is absent, or a null value, returns
-                    // current unchanged. Removing the only handler yields null, which leaves the
-                    // event with no subscribers.
-                    updated = ((System.EventHandler<GetDosCTCLTerminalCompletedEventArgs>)(System.Delegate.Remove(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<GetDosCTCLTerminalCompletedEventArgs>>(ref this.adqg, updated, current)) 
-                            == false));
-            }
-        }
-        
-        /// <summary>
-        /// Uses the same lock-free add and remove as above, on its own backing field. Each event
-        /// has a separate field, so contention on one event never makes another retry.
-        /// </summary>
-        public event System.EventHandler<getDosInstMastCompletedEventArgs> getDosInstMastCompleted {
-            add {
-                System.EventHandler<getDosInstMastCompletedEventArgs> current;
-                do {
-                    current = this.adqh;
-                    System.EventHandler<getDosInstMastCompletedEventArgs> updated;
-                    updated = ((System.EventHandler<getDosInstMastCompletedEventArgs>)(System.Delegate.Combine(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<getDosInstMastCompletedEventArgs>>(ref this.adqh, updated, current)) 
-                            == false));
-            }
-            remove {
-                System.EventHandler<getDosInstMastCompletedEventArgs> current;
-                do {
-                    current = this.adqh;
-                    System.EventHandler<getDosInstMastCompletedEventArgs> updated;
-                    updated = ((System.EventHandler<getDosInstMastCompletedEventArgs>)(System.Delegate.Remove(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<getDosInstMastCompletedEventArgs>>(ref this.adqh, updated, current)) 
-                            == false));
-            }
-        }
-        
-        /// <summary>
-        /// Uses the same compare-exchange retry pattern. A handler added twice runs twice per
-        /// completion and has to be removed twice.
-        /// </summary>
-        public event System.EventHandler<getBranchwiseExpenseCompletedEventArgs> getBranchwiseExpenseCompleted {
-            add {
-                System.EventHandler<getBranchwiseExpenseCompletedEventArgs> current;
-                do {
-                    current = this.adqi;
-                    System.EventHandler<getBranchwiseExpenseCompletedEventArgs> updated;
-                    updated = ((System.EventHandler<getBranchwiseExpenseCompletedEventArgs>)(System.Delegate.Combine(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<getBranchwiseExpenseCompletedEventArgs>>(ref this.adqi, updated, current)) 
-                            == false));
-            }
-            remove {
-                System.EventHandler<getBranchwiseExpenseCompletedEventArgs> current;
-                do {
-                    current = this.adqi;
-                    System.EventHandler<getBranchwiseExpenseCompletedEventArgs> updated;
-                    updated = ((System.EventHandler<getBranchwiseExpenseCompletedEventArgs>)(System.Delegate.Remove(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<getBranchwiseExpenseCompletedEventArgs>>(ref this.adqi, updated, current)) 
-                            == false));
-            }
-        }
-        
-        /// <summary>
-        /// Uses the same lock-free subscription pattern. Removing a handler that was never added
-        /// leaves the list unchanged and does not throw.
-        /// </summary>
-        public event System.EventHandler<GetDosSlipMasterCompletedEventArgs> GetDosSlipMasterCompleted {
-            add {
-                System.EventHandler<GetDosSlipMasterCompletedEventArgs> current;
-                do {
-                    current = this.adqj;
-                    System.EventHandler<GetDosSlipMasterCompletedEventArgs> updated;
-                    updated = ((System.EventHandler<GetDosSlipMasterCompletedEventArgs>)(System.Delegate.Combine(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<GetDosSlipMasterCompletedEventArgs>>(ref this.adqj, updated, current)) 
-                            == false));
-            }
-            remove {
-                System.EventHandler<GetDosSlipMasterCompletedEventArgs> current;
-                do {
-                    current = this.adqj;
-                    System.EventHandler<GetDosSlipMasterCompletedEventArgs> updated;
-                    updated = ((System.EventHandler<GetDosSlipMasterCompletedEventArgs>)(System.Delegate.Remove(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<GetDosSlipMasterCompletedEventArgs>>(ref this.adqj, updated, current)) 
-                            == false));
-            }
-        }
-        
-        /// <summary>
-        /// Uses the same retry loop. The exchange succeeds only if the field still holds the
-        /// instance read at the start of the attempt.
-        /// </summary>
-        public event System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs> getEmailFaxAutomateGridCompleted {
-            add {
-                System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs> current;
-                do {
-                    current = this.adqk;
-                    System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs> updated;
-                    updated = ((System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs>)(System.Delegate.Combine(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs>>(ref this.adqk, updated, current)) 
-                            == false));
-            }
-            remove {
-                System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs> current;
-                do {
-                    current = this.adqk;
-                    System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs> updated;
-                    updated = ((System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs>)(System.Delegate.Remove(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs>>(ref this.adqk, updated, current)) 
-                            == false));
-            }
-        }
-        
-        /// <summary>
-        /// Uses the same pattern on its own backing field. When the last handler is removed, the
-        /// field returns to null.
-        /// </summary>
-        public event System.EventHandler<getDosBankrecoCompletedEventArgs> getDosBankrecoCompleted {
-            add {
-                System.EventHandler<getDosBankrecoCompletedEventArgs> current;
-                do {
-                    current = this.adql;
-                    System.EventHandler<getDosBankrecoCompletedEventArgs> updated;
-                    updated = ((System.EventHandler<getDosBankrecoCompletedEventArgs>)(System.Delegate.Combine(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<getDosBankrecoCompletedEventArgs>>(ref this.adql, updated, current)) 
-                            == false));
-            }
-            remove {
-                System.EventHandler<getDosBankrecoCompletedEventArgs> current;
-                do {
-                    current = this.adql;
-                    System.EventHandler<getDosBankrecoCompletedEventArgs> updated;
-                    updated = ((System.EventHandler<getDosBankrecoCompletedEventArgs>)(System.Delegate.Remove(current, value)));
-                } while ((object.ReferenceEquals(current, System.Threading.Interlocked.CompareExchange<System.EventHandler<getDosBankrecoCompletedEventArgs>>(ref this.adql, updated, current)) 
-                            == false));
-            }
-        }
+
+        public event System.EventHandler<GetDosCTCLTerminalCompletedEventArgs> GetDosCTCLTerminalCompleted;
+
+        public event System.EventHandler<getDosInstMastCompletedEventArgs> getDosInstMastCompleted;
+
+        public event System.EventHandler<getBranchwiseExpenseCompletedEventArgs> getBranchwiseExpenseCompleted;
+
+        public event System.EventHandler<GetDosSlipMasterCompletedEventArgs> GetDosSlipMasterCompleted;
+
+        public event System.EventHandler<getEmailFaxAutomateGridCompletedEventArgs> getEmailFaxAutomateGridCompleted;
+
+        public event System.EventHandler<getDosBankrecoCompletedEventArgs> getDosBankrecoCompleted;
         
         /// <summary>
         /// Uses the same lock-free add and remove. Under contention a thread may loop several

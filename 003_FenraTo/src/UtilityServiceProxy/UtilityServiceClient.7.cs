@@ -78,91 +78,23 @@ namespace FenraTo.UtilityServiceProxy {
             add { AddCompletedHandler(ref aejr, value); }
             remove { RemoveCompletedHandler(ref aejr, value); }
         }
-
-        public event System.EventHandler<InvclientParticipantcodeCompletedEventArgs> InvclientParticipantcodeCompleted {
-            add { AddCompletedHandler(ref aejs, value); }
-            remove { RemoveCompletedHandler(ref aejs, value); }
-        }
-
-        public event System.EventHandler<InvautoSqroffenabledCompletedEventArgs> InvautoSqroffenabledCompleted {
-            add { AddCompletedHandler(ref aejt, value); }
-            remove { RemoveCompletedHandler(ref aejt, value); }
-        }
-
-        public event System.EventHandler<InvclientsegmentenabledCompletedEventArgs> InvclientsegmentenabledCompleted {
-            add { AddCompletedHandler(ref aeju, value); }
-            remove { RemoveCompletedHandler(ref aeju, value); }
-        }
-
-        public event System.EventHandler<btstinfoCompletedEventArgs> btstinfoCompleted {
-            add { AddCompletedHandler(ref aejv, value); }
-            remove { RemoveCompletedHandler(ref aejv, value); }
-        }
-
-        public event System.EventHandler<NowinactiveclientCompletedEventArgs> NowinactiveclientCompleted {
-            add { AddCompletedHandler(ref aejw, value); }
-            remove { RemoveCompletedHandler(ref aejw, value); }
-        }
-
-        public event System.EventHandler<NowclearassignCompletedEventArgs> NowclearassignCompleted {
-            add { AddCompletedHandler(ref aejx, value); }
-            remove { RemoveCompletedHandler(ref aejx, value); }
-        }
-
-        public event System.EventHandler<getDelBillCompletedEventArgs> getDelBillCompleted {
-            add { AddCompletedHandler(ref aejy, value); }
-            remove { RemoveCompletedHandler(ref aejy, value); }
-        }
-
-        public event System.EventHandler<ExpDelDetailsCompletedEventArgs> ExpDelDetailsCompleted {
-            add { AddCompletedHandler(ref aejz, value); }
-            remove { RemoveCompletedHandler(ref aejz, value); }
-        }
-
-        public event System.EventHandler<ExportClientAsianFilesCompletedEventArgs> ExportClientAsianFilesCompleted {
-            add { AddCompletedHandler(ref aeka, value); }
-            remove { RemoveCompletedHandler(ref aeka, value); }
-        }
-
-        public event System.EventHandler<getBTSTDetailsCompletedEventArgs> getBTSTDetailsCompleted {
-            add { AddCompletedHandler(ref aekb, value); }
-            remove { RemoveCompletedHandler(ref aekb, value); }
-        }
-
-        public event System.EventHandler<GetFTDealerMastersCompletedEventArgs> GetFTDealerMastersCompleted {
-            add { AddCompletedHandler(ref aekc, value); }
-            remove { RemoveCompletedHandler(ref aekc, value); }
-        }
-
-        public event System.EventHandler<GetCreditDetailsMasterCompletedEventArgs> GetCreditDetailsMasterCompleted {
-            add { AddCompletedHandler(ref aekd, value); }
-            remove { RemoveCompletedHandler(ref aekd, value); }
-        }
-
-        public event System.EventHandler<ExportCreditDetailsCompletedEventArgs> ExportCreditDetailsCompleted {
-            add { AddCompletedHandler(ref aeke, value); }
-            remove { RemoveCompletedHandler(ref aeke, value); }
-        }
-
-        public event System.EventHandler<getMarketRateCompletedEventArgs> getMarketRateCompleted {
-            add { AddCompletedHandler(ref aekf, value); }
-            remove { RemoveCompletedHandler(ref aekf, value); }
-        }
-
-        public event System.EventHandler<UpdateCheckSQLCompletedEventArgs> UpdateCheckSQLCompleted {
-            add { AddCompletedHandler(ref aekg, value); }
-            remove { RemoveCompletedHandler(ref aekg, value); }
-        }
-
-        public event System.EventHandler<getClientlisttableCompletedEventArgs> getClientlisttableCompleted {
-            add { AddCompletedHandler(ref aekh, value); }
-            remove { RemoveCompletedHandler(ref aekh, value); }
-        }
-
-        public event System.EventHandler<getUnregisteredSubBrokDetailsCompletedEventArgs> getUnregisteredSubBrokDetailsCompleted {
-            add { AddCompletedHandler(ref aeki, value); }
-            remove { RemoveCompletedHandler(ref aeki, value); }
-        }
+        public event System.EventHandler<InvclientParticipantcodeCompletedEventArgs> InvclientParticipantcodeCompleted;
+        public event System.EventHandler<InvautoSqroffenabledCompletedEventArgs> InvautoSqroffenabledCompleted;
+        public event System.EventHandler<InvclientsegmentenabledCompletedEventArgs> InvclientsegmentenabledCompleted;
+        public event System.EventHandler<btstinfoCompletedEventArgs> btstinfoCompleted;
+        public event System.EventHandler<NowinactiveclientCompletedEventArgs> NowinactiveclientCompleted;
+        public event System.EventHandler<NowclearassignCompletedEventArgs> NowclearassignCompleted;
+        public event System.EventHandler<getDelBillCompletedEventArgs> getDelBillCompleted;
+        public event System.EventHandler<ExpDelDetailsCompletedEventArgs> ExpDelDetailsCompleted;
+        public event System.EventHandler<ExportClientAsianFilesCompletedEventArgs> ExportClientAsianFilesCompleted;
+        public event System.EventHandler<getBTSTDetailsCompletedEventArgs> getBTSTDetailsCompleted;
+        public event System.EventHandler<GetFTDealerMastersCompletedEventArgs> GetFTDealerMastersCompleted;
+        public event System.EventHandler<GetCreditDetailsMasterCompletedEventArgs> GetCreditDetailsMasterCompleted;
+        public event System.EventHandler<ExportCreditDetailsCompletedEventArgs> ExportCreditDetailsCompleted;
+        public event System.EventHandler<getMarketRateCompletedEventArgs> getMarketRateCompleted;
+        public event System.EventHandler<UpdateCheckSQLCompletedEventArgs> UpdateCheckSQLCompleted;
+        public event System.EventHandler<getClientlisttableCompletedEventArgs> getClientlisttableCompleted;
+        public event System.EventHandler<getUnregisteredSubBrokDetailsCompletedEventArgs> getUnregisteredSubBrokDetailsCompleted;
     }
 }
 #pragma warning restore 1591
