@@ -209,33 +209,7 @@ namespace FenraTo.AddonProxy
         /// backing field. Concurrent subscribers never block, and a lost race retries until the
         /// swap succeeds.
         /// </summary>
-        public event EventHandler<AsyncCompletedEventArgs> LogoutCompleted
-        {
-            add
-            {
-                EventHandler<AsyncCompletedEventArgs> handler2;
-                EventHandler<AsyncCompletedEventArgs> logoutCompleted = this.aayv;
-                do
-                {
-                    handler2 = logoutCompleted;
-                    EventHandler<AsyncCompletedEventArgs> handler3 = (EventHandler<AsyncCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    logoutCompleted = Interlocked.CompareExchange<EventHandler<AsyncCompletedEventArgs>>(ref this.aayv, handler3, handler2);
-                }
-                while (logoutCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<AsyncCompletedEventArgs> handler2;
-                EventHandler<AsyncCompletedEventArgs> logoutCompleted = this.aayv;
-                do
-                {
-                    handler2 = logoutCompleted;
-                    EventHandler<AsyncCompletedEventArgs> handler3 = (EventHandler<AsyncCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    logoutCompleted = Interlocked.CompareExchange<EventHandler<AsyncCompletedEventArgs>>(ref this.aayv, handler3, handler2);
-                }
-                while (logoutCompleted != handler2);
-            }
-        }
+        public event EventHandler<AsyncCompletedEventArgs> LogoutCompleted;
         
         public event System.EventHandler<CheckConnCompletedEventArgs> CheckConnCompleted;
         
@@ -247,64 +221,12 @@ namespace FenraTo.AddonProxy
         /// Same lock-free subscription loop. This event and OptionHistoryBaseCompleted share an
         /// argument type but use separate backing fields, so their handlers never mix.
         /// </summary>
-        public event EventHandler<AsyncCompletedEventArgs> OptionHistoryCompleted
-        {
-            add
-            {
-                EventHandler<AsyncCompletedEventArgs> handler2;
-                EventHandler<AsyncCompletedEventArgs> optionHistoryCompleted = this.aayz;
-                do
-                {
-                    handler2 = optionHistoryCompleted;
-                    EventHandler<AsyncCompletedEventArgs> handler3 = (EventHandler<AsyncCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    optionHistoryCompleted = Interlocked.CompareExchange<EventHandler<AsyncCompletedEventArgs>>(ref this.aayz, handler3, handler2);
-                }
-                while (optionHistoryCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<AsyncCompletedEventArgs> handler2;
-                EventHandler<AsyncCompletedEventArgs> optionHistoryCompleted = this.aayz;
-                do
-                {
-                    handler2 = optionHistoryCompleted;
-                    EventHandler<AsyncCompletedEventArgs> handler3 = (EventHandler<AsyncCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    optionHistoryCompleted = Interlocked.CompareExchange<EventHandler<AsyncCompletedEventArgs>>(ref this.aayz, handler3, handler2);
-                }
-                while (optionHistoryCompleted != handler2);
-            }
-        }
+        public event EventHandler<AsyncCompletedEventArgs> OptionHistoryCompleted;
 
         /// <summary>
         /// Same lock-free subscription loop, over a field separate from OptionHistoryCompleted's.
         /// </summary>
-        public event EventHandler<AsyncCompletedEventArgs> OptionHistoryBaseCompleted
-        {
-            add
-            {
-                EventHandler<AsyncCompletedEventArgs> handler2;
-                EventHandler<AsyncCompletedEventArgs> optionHistoryBaseCompleted = this.aaza;
-                do
-                {
-                    handler2 = optionHistoryBaseCompleted;
-                    EventHandler<AsyncCompletedEventArgs> handler3 = (EventHandler<AsyncCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    optionHistoryBaseCompleted = Interlocked.CompareExchange<EventHandler<AsyncCompletedEventArgs>>(ref this.aaza, handler3, handler2);
-                }
-                while (optionHistoryBaseCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<AsyncCompletedEventArgs> handler2;
-                EventHandler<AsyncCompletedEventArgs> optionHistoryBaseCompleted = this.aaza;
-                do
-                {
-                    handler2 = optionHistoryBaseCompleted;
-                    EventHandler<AsyncCompletedEventArgs> handler3 = (EventHandler<AsyncCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    optionHistoryBaseCompleted = Interlocked.CompareExchange<EventHandler<AsyncCompletedEventArgs>>(ref this.aaza, handler3, handler2);
-                }
-                while (optionHistoryBaseCompleted != handler2);
-            }
-        }
+        public event EventHandler<AsyncCompletedEventArgs> OptionHistoryBaseCompleted;
         
         public event System.EventHandler<FiletoClszipCompletedEventArgs> FiletoClszipCompleted;
         
@@ -318,65 +240,13 @@ namespace FenraTo.AddonProxy
         /// Same lock-free subscription loop. This event and DuplClientChqNoCompleted share an
         /// argument type but use separate fields.
         /// </summary>
-        public event EventHandler<AsyncCompletedEventArgs> DuplicateChequeNoCompleted
-        {
-            add
-            {
-                EventHandler<AsyncCompletedEventArgs> handler2;
-                EventHandler<AsyncCompletedEventArgs> duplicateChequeNoCompleted = this.aazf;
-                do
-                {
-                    handler2 = duplicateChequeNoCompleted;
-                    EventHandler<AsyncCompletedEventArgs> handler3 = (EventHandler<AsyncCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    duplicateChequeNoCompleted = Interlocked.CompareExchange<EventHandler<AsyncCompletedEventArgs>>(ref this.aazf, handler3, handler2);
-                }
-                while (duplicateChequeNoCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<AsyncCompletedEventArgs> handler2;
-                EventHandler<AsyncCompletedEventArgs> duplicateChequeNoCompleted = this.aazf;
-                do
-                {
-                    handler2 = duplicateChequeNoCompleted;
-                    EventHandler<AsyncCompletedEventArgs> handler3 = (EventHandler<AsyncCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    duplicateChequeNoCompleted = Interlocked.CompareExchange<EventHandler<AsyncCompletedEventArgs>>(ref this.aazf, handler3, handler2);
-                }
-                while (duplicateChequeNoCompleted != handler2);
-            }
-        }
+        public event EventHandler<AsyncCompletedEventArgs> DuplicateChequeNoCompleted;
 
         /// <summary>
         /// Same lock-free subscription loop, over a field separate from
         /// DuplicateChequeNoCompleted's.
         /// </summary>
-        public event EventHandler<AsyncCompletedEventArgs> DuplClientChqNoCompleted
-        {
-            add
-            {
-                EventHandler<AsyncCompletedEventArgs> handler2;
-                EventHandler<AsyncCompletedEventArgs> duplClientChqNoCompleted = this.aazg;
-                do
-                {
-                    handler2 = duplClientChqNoCompleted;
-                    EventHandler<AsyncCompletedEventArgs> handler3 = (EventHandler<AsyncCompletedEventArgs>) Delegate.Combine(handler2, value);
-                    duplClientChqNoCompleted = Interlocked.CompareExchange<EventHandler<AsyncCompletedEventArgs>>(ref this.aazg, handler3, handler2);
-                }
-                while (duplClientChqNoCompleted != handler2);
-            }
-            remove
-            {
-                EventHandler<AsyncCompletedEventArgs> handler2;
-                EventHandler<AsyncCompletedEventArgs> duplClientChqNoCompleted = this.aazg;
-                do
-                {
-                    handler2 = duplClientChqNoCompleted;
-                    EventHandler<AsyncCompletedEventArgs> handler3 = (EventHandler<AsyncCompletedEventArgs>) Delegate.Remove(handler2, value);
-                    duplClientChqNoCompleted = Interlocked.CompareExchange<EventHandler<AsyncCompletedEventArgs>>(ref this.aazg, handler3, handler2);
-                }
-                while (duplClientChqNoCompleted != handler2);
-            }
-        }
+        public event EventHandler<AsyncCompletedEventArgs> DuplClientChqNoCompleted;
         
         public event System.EventHandler<GetFirmDetailsCompletedEventArgs> GetFirmDetailsCompleted;
         

@@ -45,113 +45,29 @@ namespace FenraTo.DayToDayProxy {
         /// operation never affects another; the field named here must stay paired with this event
         /// in both accessors, or handlers will be added to one list and removed from another.
         /// </summary>
-        public event System.EventHandler<getMasterDtlsCompletedEventArgs> getMasterDtlsCompleted {
-            add {
-                AddCompletedHandler(ref this.abjr, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abjr, value);
-            }
-        }
+        public event System.EventHandler<getMasterDtlsCompletedEventArgs> getMasterDtlsCompleted;
         
-        public event System.EventHandler<CompanyForExchange_BooktypeCompletedEventArgs> CompanyForExchange_BooktypeCompleted {
-            add {
-                AddCompletedHandler(ref this.abjs, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abjs, value);
-            }
-        }
+        public event System.EventHandler<CompanyForExchange_BooktypeCompletedEventArgs> CompanyForExchange_BooktypeCompleted;
         
-        public event System.EventHandler<ClientNetRateDtlsCompletedEventArgs> ClientNetRateDtlsCompleted {
-            add {
-                AddCompletedHandler(ref this.abjt, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abjt, value);
-            }
-        }
+        public event System.EventHandler<ClientNetRateDtlsCompletedEventArgs> ClientNetRateDtlsCompleted;
         
-        public event System.EventHandler<SaveManualTransEntryCompletedEventArgs> SaveManualTransEntryCompleted {
-            add {
-                AddCompletedHandler(ref this.abju, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abju, value);
-            }
-        }
+        public event System.EventHandler<SaveManualTransEntryCompletedEventArgs> SaveManualTransEntryCompleted;
         
-        public event System.EventHandler<getMTCClientListCompletedEventArgs> getMTCClientListCompleted {
-            add {
-                AddCompletedHandler(ref this.abjv, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abjv, value);
-            }
-        }
+        public event System.EventHandler<getMTCClientListCompletedEventArgs> getMTCClientListCompleted;
         
-        public event System.EventHandler<getCheckLockStatusCompletedEventArgs> getCheckLockStatusCompleted {
-            add {
-                AddCompletedHandler(ref this.abjw, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abjw, value);
-            }
-        }
+        public event System.EventHandler<getCheckLockStatusCompletedEventArgs> getCheckLockStatusCompleted;
         
-        public event System.EventHandler<AutoPayVoucherDetailsCompletedEventArgs> AutoPayVoucherDetailsCompleted {
-            add {
-                AddCompletedHandler(ref this.abjx, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abjx, value);
-            }
-        }
+        public event System.EventHandler<AutoPayVoucherDetailsCompletedEventArgs> AutoPayVoucherDetailsCompleted;
         
-        public event System.EventHandler<payautoCompletedEventArgs> payautoCompleted {
-            add {
-                AddCompletedHandler(ref this.abjy, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abjy, value);
-            }
-        }
+        public event System.EventHandler<payautoCompletedEventArgs> payautoCompleted;
         
-        public event System.EventHandler<payautoSaveCompletedEventArgs> payautoSaveCompleted {
-            add {
-                AddCompletedHandler(ref this.abjz, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abjz, value);
-            }
-        }
+        public event System.EventHandler<payautoSaveCompletedEventArgs> payautoSaveCompleted;
         
-        public event System.EventHandler<getExportBonusallocCompletedEventArgs> getExportBonusallocCompleted {
-            add {
-                AddCompletedHandler(ref this.abka, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abka, value);
-            }
-        }
+        public event System.EventHandler<getExportBonusallocCompletedEventArgs> getExportBonusallocCompleted;
         
-        public event System.EventHandler<getdetforBonusallocCompletedEventArgs> getdetforBonusallocCompleted {
-            add {
-                AddCompletedHandler(ref this.abkb, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkb, value);
-            }
-        }
+        public event System.EventHandler<getdetforBonusallocCompletedEventArgs> getdetforBonusallocCompleted;
         
-        public event System.EventHandler<getLiquidbeesCompletedEventArgs> getLiquidbeesCompleted {
-            add {
-                AddCompletedHandler(ref this.abkc, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkc, value);
-            }
-        }
+        public event System.EventHandler<getLiquidbeesCompletedEventArgs> getLiquidbeesCompleted;
         
         public event System.EventHandler<saveliquidbeesallocCompletedEventArgs> saveliquidbeesallocCompleted {
             add {
@@ -162,32 +78,11 @@ namespace FenraTo.DayToDayProxy {
             }
         }
         
-        public event System.EventHandler<checkisinCompletedEventArgs> checkisinCompleted {
-            add {
-                AddCompletedHandler(ref this.abke, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abke, value);
-            }
-        }
+        public event System.EventHandler<checkisinCompletedEventArgs> checkisinCompleted;
         
-        public event System.EventHandler<getMasterdetforBonusallocCompletedEventArgs> getMasterdetforBonusallocCompleted {
-            add {
-                AddCompletedHandler(ref this.abkf, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkf, value);
-            }
-        }
+        public event System.EventHandler<getMasterdetforBonusallocCompletedEventArgs> getMasterdetforBonusallocCompleted;
         
-        public event System.EventHandler<GetBankAccountCompletedEventArgs> GetBankAccountCompleted {
-            add {
-                AddCompletedHandler(ref this.abkg, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkg, value);
-            }
-        }
+        public event System.EventHandler<GetBankAccountCompletedEventArgs> GetBankAccountCompleted;
         
         public event System.EventHandler<GetReceiptRequestCompletedEventArgs> GetReceiptRequestCompleted {
             add {
@@ -247,13 +142,6 @@ namespace FenraTo.DayToDayProxy {
             }
         }
         
-        public event System.EventHandler<getImageCompletedEventArgs> getImageCompleted {
-            add {
-                AddCompletedHandler(ref this.abkn, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkn, value);
-            }
-        }
+        public event System.EventHandler<getImageCompletedEventArgs> getImageCompleted;
     }
 }

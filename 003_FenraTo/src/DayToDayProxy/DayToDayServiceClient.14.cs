@@ -11,10 +11,7 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public event System.EventHandler<getColCashEquilanDetailsCompletedEventArgs> getColCashEquilanDetailsCompleted {
-            add { AddCompletedHandler(ref abkp, value); }
-            remove { RemoveCompletedHandler(ref abkp, value); }
-        }
+        public event System.EventHandler<getColCashEquilanDetailsCompletedEventArgs> getColCashEquilanDetailsCompleted;
         
         /// <remarks/>
         public event System.EventHandler<ColCashEquilanGridDetailsCompletedEventArgs> ColCashEquilanGridDetailsCompleted {
@@ -29,94 +26,49 @@ namespace FenraTo.DayToDayProxy {
         }
 
         /// <remarks/>
-        public event System.EventHandler<getCompanyDetailsCompletedEventArgs> getCompanyDetailsCompleted {
-            add { AddCompletedHandler(ref abks, value); }
-            remove { RemoveCompletedHandler(ref abks, value); }
-        }
+        public event System.EventHandler<getCompanyDetailsCompletedEventArgs> getCompanyDetailsCompleted;
 
         /// <remarks/>
-        public event System.EventHandler<InstXLSGetClientCompletedEventArgs> InstXLSGetClientCompleted {
-            add { AddCompletedHandler(ref abkt, value); }
-            remove { RemoveCompletedHandler(ref abkt, value); }
-        }
+        public event System.EventHandler<InstXLSGetClientCompletedEventArgs> InstXLSGetClientCompleted;
 
         /// <remarks/>
-        public event System.EventHandler<InstexcelreportCompletedEventArgs> InstexcelreportCompleted {
-            add { AddCompletedHandler(ref abku, value); }
-            remove { RemoveCompletedHandler(ref abku, value); }
-        }
+        public event System.EventHandler<InstexcelreportCompletedEventArgs> InstexcelreportCompleted;
 
         /// <remarks/>
-        public event System.EventHandler<getFIIXLSFamilyMasterCompletedEventArgs> getFIIXLSFamilyMasterCompleted {
-            add { AddCompletedHandler(ref abkv, value); }
-            remove { RemoveCompletedHandler(ref abkv, value); }
-        }
+        public event System.EventHandler<getFIIXLSFamilyMasterCompletedEventArgs> getFIIXLSFamilyMasterCompleted;
 
         /// <remarks/>
-        public event System.EventHandler<getSmsMasterDtlsCompletedEventArgs> getSmsMasterDtlsCompleted {
-            add { AddCompletedHandler(ref abkw, value); }
-            remove { RemoveCompletedHandler(ref abkw, value); }
-        }
+        public event System.EventHandler<getSmsMasterDtlsCompletedEventArgs> getSmsMasterDtlsCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<getSmsClientDtlsCompletedEventArgs> getSmsClientDtlsCompleted {
-            add { AddCompletedHandler(ref abkx, value); }
-            remove { RemoveCompletedHandler(ref abkx, value); }
-        }
+        public event System.EventHandler<getSmsClientDtlsCompletedEventArgs> getSmsClientDtlsCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<GenerateSmsChargesCompletedEventArgs> GenerateSmsChargesCompleted {
-            add { AddCompletedHandler(ref abky, value); }
-            remove { RemoveCompletedHandler(ref abky, value); }
-        }
+        public event System.EventHandler<GenerateSmsChargesCompletedEventArgs> GenerateSmsChargesCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<GetFirmNUmberCompletedEventArgs> GetFirmNUmberCompleted {
-            add { AddCompletedHandler(ref abkz, value); }
-            remove { RemoveCompletedHandler(ref abkz, value); }
-        }
+        public event System.EventHandler<GetFirmNUmberCompletedEventArgs> GetFirmNUmberCompleted;
 
         /// <remarks/>
-        public event System.EventHandler<getNBFCtoSecuritiesDetailsCompletedEventArgs> getNBFCtoSecuritiesDetailsCompleted {
-            add { AddCompletedHandler(ref abla, value); }
-            remove { RemoveCompletedHandler(ref abla, value); }
-        }
+        public event System.EventHandler<getNBFCtoSecuritiesDetailsCompletedEventArgs> getNBFCtoSecuritiesDetailsCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<getNBFCtoSecuritiesDetailsFilterCompletedEventArgs> getNBFCtoSecuritiesDetailsFilterCompleted {
-            add { AddCompletedHandler(ref ablb, value); }
-            remove { RemoveCompletedHandler(ref ablb, value); }
-        }
+        public event System.EventHandler<getNBFCtoSecuritiesDetailsFilterCompletedEventArgs> getNBFCtoSecuritiesDetailsFilterCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<GetNBFCtoSecurityCompletedEventArgs> GetNBFCtoSecurityCompleted {
-            add { AddCompletedHandler(ref ablc, value); }
-            remove { RemoveCompletedHandler(ref ablc, value); }
-        }
+        public event System.EventHandler<GetNBFCtoSecurityCompletedEventArgs> GetNBFCtoSecurityCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<insertNBFCtoSecurityCompletedEventArgs> insertNBFCtoSecurityCompleted {
-            add { AddCompletedHandler(ref abld, value); }
-            remove { RemoveCompletedHandler(ref abld, value); }
-        }
+        public event System.EventHandler<insertNBFCtoSecurityCompletedEventArgs> insertNBFCtoSecurityCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<GetChequeDDCompletedEventArgs> GetChequeDDCompleted {
-            add { AddCompletedHandler(ref able, value); }
-            remove { RemoveCompletedHandler(ref able, value); }
-        }
+        public event System.EventHandler<GetChequeDDCompletedEventArgs> GetChequeDDCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<AuditReceiptRequestCompletedEventArgs> AuditReceiptRequestCompleted {
-            add { AddCompletedHandler(ref ablf, value); }
-            remove { RemoveCompletedHandler(ref ablf, value); }
-        }
+        public event System.EventHandler<AuditReceiptRequestCompletedEventArgs> AuditReceiptRequestCompleted;
 
         /// <remarks/>
-        public event System.EventHandler<ChangeDeliveryStatusCompletedEventArgs> ChangeDeliveryStatusCompleted {
-            add { AddCompletedHandler(ref ablg, value); }
-            remove { RemoveCompletedHandler(ref ablg, value); }
-        }
+        public event System.EventHandler<ChangeDeliveryStatusCompletedEventArgs> ChangeDeliveryStatusCompleted;
         
         /// <remarks/>
         public event System.EventHandler<getClientdefaulterCompletedEventArgs> getClientdefaulterCompleted {
@@ -125,15 +77,9 @@ namespace FenraTo.DayToDayProxy {
         }
         
         /// <remarks/>
-        public event System.EventHandler<updateDefTagCompletedEventArgs> updateDefTagCompleted {
-            add { AddCompletedHandler(ref abli, value); }
-            remove { RemoveCompletedHandler(ref abli, value); }
-        }
+        public event System.EventHandler<updateDefTagCompletedEventArgs> updateDefTagCompleted;
 
         /// <remarks/>
-        public event System.EventHandler<getShortMarginCliCompletedEventArgs> getShortMarginCliCompleted {
-            add { AddCompletedHandler(ref ablj, value); }
-            remove { RemoveCompletedHandler(ref ablj, value); }
-        }
+        public event System.EventHandler<getShortMarginCliCompletedEventArgs> getShortMarginCliCompleted;
     }
 }

@@ -360,26 +360,7 @@ namespace FenraTo.DayToDayProxy {
             }
         }
         
-        public event System.EventHandler<FenraTo.DayToDayProxy.PoabenformulaCompletedEventArgs> PoabenformulaCompleted {
-            add {
-                System.EventHandler<FenraTo.DayToDayProxy.PoabenformulaCompletedEventArgs> inValue78 = this.PoabenformulaCompletedField;
-                System.EventHandler<FenraTo.DayToDayProxy.PoabenformulaCompletedEventArgs> outValue78;
-                do {
-                    outValue78 = inValue78;
-                    System.EventHandler<FenraTo.DayToDayProxy.PoabenformulaCompletedEventArgs> value78 = ((System.EventHandler<FenraTo.DayToDayProxy.PoabenformulaCompletedEventArgs>) (System.Delegate.Combine(outValue78, value)));
-                    inValue78 = System.Threading.Interlocked.CompareExchange(ref this.PoabenformulaCompletedField, value78, outValue78);
-                } while ((inValue78 != outValue78));
-            }
-            remove {
-                System.EventHandler<FenraTo.DayToDayProxy.PoabenformulaCompletedEventArgs> inValue79 = this.PoabenformulaCompletedField;
-                System.EventHandler<FenraTo.DayToDayProxy.PoabenformulaCompletedEventArgs> outValue79;
-                do {
-                    outValue79 = inValue79;
-                    System.EventHandler<FenraTo.DayToDayProxy.PoabenformulaCompletedEventArgs> value79 = ((System.EventHandler<FenraTo.DayToDayProxy.PoabenformulaCompletedEventArgs>) (System.Delegate.Remove(outValue79, value)));
-                    inValue79 = System.Threading.Interlocked.CompareExchange(ref this.PoabenformulaCompletedField, value79, outValue79);
-                } while ((inValue79 != outValue79));
-            }
-        }
+        public event System.EventHandler<FenraTo.DayToDayProxy.PoabenformulaCompletedEventArgs> PoabenformulaCompleted;
         
         public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> PoatoBenSaveCompleted {
             add {
@@ -402,88 +383,12 @@ namespace FenraTo.DayToDayProxy {
             }
         }
         
-        public event System.EventHandler<FenraTo.DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs> getDospoatomarketinstructionCompleted {
-            add {
-                System.EventHandler<FenraTo.DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs> inValue82 = this.getDospoatomarketinstructionCompletedField;
-                System.EventHandler<FenraTo.DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs> outValue82;
-                do {
-                    outValue82 = inValue82;
-                    System.EventHandler<FenraTo.DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs> value82 = ((System.EventHandler<FenraTo.DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs>) (System.Delegate.Combine(outValue82, value)));
-                    inValue82 = System.Threading.Interlocked.CompareExchange(ref this.getDospoatomarketinstructionCompletedField, value82, outValue82);
-                } while ((inValue82 != outValue82));
-            }
-            remove {
-                System.EventHandler<FenraTo.DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs> inValue83 = this.getDospoatomarketinstructionCompletedField;
-                System.EventHandler<FenraTo.DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs> outValue83;
-                do {
-                    outValue83 = inValue83;
-                    System.EventHandler<FenraTo.DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs> value83 = ((System.EventHandler<FenraTo.DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs>) (System.Delegate.Remove(outValue83, value)));
-                    inValue83 = System.Threading.Interlocked.CompareExchange(ref this.getDospoatomarketinstructionCompletedField, value83, outValue83);
-                } while ((inValue83 != outValue83));
-            }
-        }
+        public event System.EventHandler<FenraTo.DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs> getDospoatomarketinstructionCompleted;
         
-        public event System.EventHandler<FenraTo.DayToDayProxy.getDospoatobeninstructionCompletedEventArgs> getDospoatobeninstructionCompleted {
-            add {
-                System.EventHandler<FenraTo.DayToDayProxy.getDospoatobeninstructionCompletedEventArgs> inValue84 = this.getDospoatobeninstructionCompletedField;
-                System.EventHandler<FenraTo.DayToDayProxy.getDospoatobeninstructionCompletedEventArgs> outValue84;
-                do {
-                    outValue84 = inValue84;
-                    System.EventHandler<FenraTo.DayToDayProxy.getDospoatobeninstructionCompletedEventArgs> value84 = ((System.EventHandler<FenraTo.DayToDayProxy.getDospoatobeninstructionCompletedEventArgs>) (System.Delegate.Combine(outValue84, value)));
-                    inValue84 = System.Threading.Interlocked.CompareExchange(ref this.getDospoatobeninstructionCompletedField, value84, outValue84);
-                } while ((inValue84 != outValue84));
-            }
-            remove {
-                System.EventHandler<FenraTo.DayToDayProxy.getDospoatobeninstructionCompletedEventArgs> inValue85 = this.getDospoatobeninstructionCompletedField;
-                System.EventHandler<FenraTo.DayToDayProxy.getDospoatobeninstructionCompletedEventArgs> outValue85;
-                do {
-                    outValue85 = inValue85;
-                    System.EventHandler<FenraTo.DayToDayProxy.getDospoatobeninstructionCompletedEventArgs> value85 = ((System.EventHandler<FenraTo.DayToDayProxy.getDospoatobeninstructionCompletedEventArgs>) (System.Delegate.Remove(outValue85, value)));
-                    inValue85 = System.Threading.Interlocked.CompareExchange(ref this.getDospoatobeninstructionCompletedField, value85, outValue85);
-                } while ((inValue85 != outValue85));
-            }
-        }
+        public event System.EventHandler<FenraTo.DayToDayProxy.getDospoatobeninstructionCompletedEventArgs> getDospoatobeninstructionCompleted;
         
-        public event System.EventHandler<FenraTo.DayToDayProxy.getScripwisedetailsCompletedEventArgs> getScripwisedetailsCompleted {
-            add {
-                System.EventHandler<FenraTo.DayToDayProxy.getScripwisedetailsCompletedEventArgs> inValue86 = this.getScripwisedetailsCompletedField;
-                System.EventHandler<FenraTo.DayToDayProxy.getScripwisedetailsCompletedEventArgs> outValue86;
-                do {
-                    outValue86 = inValue86;
-                    System.EventHandler<FenraTo.DayToDayProxy.getScripwisedetailsCompletedEventArgs> value86 = ((System.EventHandler<FenraTo.DayToDayProxy.getScripwisedetailsCompletedEventArgs>) (System.Delegate.Combine(outValue86, value)));
-                    inValue86 = System.Threading.Interlocked.CompareExchange(ref this.getScripwisedetailsCompletedField, value86, outValue86);
-                } while ((inValue86 != outValue86));
-            }
-            remove {
-                System.EventHandler<FenraTo.DayToDayProxy.getScripwisedetailsCompletedEventArgs> inValue87 = this.getScripwisedetailsCompletedField;
-                System.EventHandler<FenraTo.DayToDayProxy.getScripwisedetailsCompletedEventArgs> outValue87;
-                do {
-                    outValue87 = inValue87;
-                    System.EventHandler<FenraTo.DayToDayProxy.getScripwisedetailsCompletedEventArgs> value87 = ((System.EventHandler<FenraTo.DayToDayProxy.getScripwisedetailsCompletedEventArgs>) (System.Delegate.Remove(outValue87, value)));
-                    inValue87 = System.Threading.Interlocked.CompareExchange(ref this.getScripwisedetailsCompletedField, value87, outValue87);
-                } while ((inValue87 != outValue87));
-            }
-        }
+        public event System.EventHandler<FenraTo.DayToDayProxy.getScripwisedetailsCompletedEventArgs> getScripwisedetailsCompleted;
         
-        public event System.EventHandler<FenraTo.DayToDayProxy.SaveInsertPhysicalCompletedEventArgs> SaveInsertPhysicalCompleted {
-            add {
-                System.EventHandler<FenraTo.DayToDayProxy.SaveInsertPhysicalCompletedEventArgs> inValue88 = this.SaveInsertPhysicalCompletedField;
-                System.EventHandler<FenraTo.DayToDayProxy.SaveInsertPhysicalCompletedEventArgs> outValue88;
-                do {
-                    outValue88 = inValue88;
-                    System.EventHandler<FenraTo.DayToDayProxy.SaveInsertPhysicalCompletedEventArgs> value88 = ((System.EventHandler<FenraTo.DayToDayProxy.SaveInsertPhysicalCompletedEventArgs>) (System.Delegate.Combine(outValue88, value)));
-                    inValue88 = System.Threading.Interlocked.CompareExchange(ref this.SaveInsertPhysicalCompletedField, value88, outValue88);
-                } while ((inValue88 != outValue88));
-            }
-            remove {
-                System.EventHandler<FenraTo.DayToDayProxy.SaveInsertPhysicalCompletedEventArgs> inValue89 = this.SaveInsertPhysicalCompletedField;
-                System.EventHandler<FenraTo.DayToDayProxy.SaveInsertPhysicalCompletedEventArgs> outValue89;
-                do {
-                    outValue89 = inValue89;
-                    System.EventHandler<FenraTo.DayToDayProxy.SaveInsertPhysicalCompletedEventArgs> value89 = ((System.EventHandler<FenraTo.DayToDayProxy.SaveInsertPhysicalCompletedEventArgs>) (System.Delegate.Remove(outValue89, value)));
-                    inValue89 = System.Threading.Interlocked.CompareExchange(ref this.SaveInsertPhysicalCompletedField, value89, outValue89);
-                } while ((inValue89 != outValue89));
-            }
-        }
+        public event System.EventHandler<FenraTo.DayToDayProxy.SaveInsertPhysicalCompletedEventArgs> SaveInsertPhysicalCompleted;
     }
 }

@@ -9,29 +9,15 @@ namespace FenraTo.DayToDayProxy
         /// handler twice means it is invoked twice, and removing one that was never added has no
         /// effect.
         /// </summary>
-        public event System.EventHandler<GetsearchtdsClientCompletedEventArgs> GetsearchtdsClientCompleted
-        {
-            // The += on a field inside a custom accessor is not atomic, so adding or removing from
-            // several threads at once can lose a handler.
-            add { abps += value; }
-            remove { abps -= value; }
-        }
+        public event System.EventHandler<GetsearchtdsClientCompletedEventArgs> GetsearchtdsClientCompleted;
 
         /// <summary>
         /// Same storage pattern as the other completion events, with one backing field for each
         /// event.
         /// </summary>
-        public event System.EventHandler<getPoatoMarginPledgeCompletedEventArgs> getPoatoMarginPledgeCompleted
-        {
-            add { abpt += value; }
-            remove { abpt -= value; }
-        }
+        public event System.EventHandler<getPoatoMarginPledgeCompletedEventArgs> getPoatoMarginPledgeCompleted;
 
-        public event System.EventHandler<UpdatePoatoMarginPledgeCompletedEventArgs> UpdatePoatoMarginPledgeCompleted
-        {
-            add { abpu += value; }
-            remove { abpu -= value; }
-        }
+        public event System.EventHandler<UpdatePoatoMarginPledgeCompletedEventArgs> UpdatePoatoMarginPledgeCompleted;
 
         /// <summary>
         /// Nothing in this class raises this event. It only collects and removes subscribers.
@@ -42,23 +28,11 @@ namespace FenraTo.DayToDayProxy
             remove { abpv -= value; }
         }
 
-        public event System.EventHandler<getPledgeExecutiondtCompletedEventArgs> getPledgeExecutiondtCompleted
-        {
-            add { abpw += value; }
-            remove { abpw -= value; }
-        }
+        public event System.EventHandler<getPledgeExecutiondtCompletedEventArgs> getPledgeExecutiondtCompleted;
 
-        public event System.EventHandler<getproductdetailsCompletedEventArgs> getproductdetailsCompleted
-        {
-            add { abpx += value; }
-            remove { abpx -= value; }
-        }
+        public event System.EventHandler<getproductdetailsCompletedEventArgs> getproductdetailsCompleted;
 
-        public event System.EventHandler<ExchangerecpayconversionCompletedEventArgs> ExchangerecpayconversionCompleted
-        {
-            add { abpy += value; }
-            remove { abpy -= value; }
-        }
+        public event System.EventHandler<ExchangerecpayconversionCompletedEventArgs> ExchangerecpayconversionCompleted;
 
         /// <summary>
         /// Each Async member starts a Task on the default scheduler and returns void. Calls made

@@ -316,101 +316,18 @@ namespace FenraTo.DayToDayProxy {
         /// Delegates are immutable: each pass builds a new combined list and publishes it only if
         /// the backing field still holds the snapshot it started from.
         /// </summary>
-        public event System.EventHandler<UpdateBulkbrokerageCompletedEventArgs> UpdateBulkbrokerageCompleted {
-            add {
-                // The first snapshot is read outside the loop. Each retry reuses the value
-                // CompareExchange returned, so the field is not read a second time.
-                System.EventHandler<UpdateBulkbrokerageCompletedEventArgs> inValue = this.abdm;
-                System.EventHandler<UpdateBulkbrokerageCompletedEventArgs> comparand;
-                do
-                {
-                    comparand = inValue;
-                    // Delegate.Combine with a null comparand returns the new handler alone, so the
-                    // first subscriber needs no special case.
-                    System.EventHandler<UpdateBulkbrokerageCompletedEventArgs> value2 = (System.EventHandler<UpdateBulkbrokerageCompletedEventArgs>) System.Delegate.Combine(comparand, value);
-                    // CompareExchange stores the combined delegate only if the field still equals
-                    // the snapshot, and it always returns the value it found. If another thread
-                    // changed the field in between, that newer value becomes the next snapshot and
-                    // the combine is redone, so neither subscription overwrites the other.
-                    inValue = System.Threading.Interlocked.CompareExchange<System.EventHandler<UpdateBulkbrokerageCompletedEventArgs>>(ref this.abdm, value2, comparand);
-                }
-                while ((object) inValue != (object) comparand);
-            }
-            // Removal mirrors the add accessor. The same compare-and-swap retry keeps a concurrent
-            // add or remove from being dropped.
-            remove {
-                System.EventHandler<UpdateBulkbrokerageCompletedEventArgs> inValue = this.abdm;
-                System.EventHandler<UpdateBulkbrokerageCompletedEventArgs> comparand;
-                do
-                {
-                    comparand = inValue;
-                    // Delegate.Remove takes out the last occurrence of the handler's invocation
-                    // list. It returns null once the list is empty and returns the list unchanged
-                    // if the handler was never added, so removing twice is harmless.
-                    System.EventHandler<UpdateBulkbrokerageCompletedEventArgs> value2 = (System.EventHandler<UpdateBulkbrokerageCompletedEventArgs>) System.Delegate.Remove(comparand, value);
-                    inValue = System.Threading.Interlocked.CompareExchange<System.EventHandler<UpdateBulkbrokerageCompletedEventArgs>>(ref this.abdm, value2, comparand);
-                }
-                while ((object) inValue != (object) comparand);
-            }
-        }
+        public event System.EventHandler<UpdateBulkbrokerageCompletedEventArgs> UpdateBulkbrokerageCompleted;
         
         /// <summary>
         /// Same lock-free add/remove pattern as the bulk brokerage event, kept on its own backing
         /// field so each completion event has an independent subscriber list.
         /// </summary>
-        public event System.EventHandler<getBulkbrokeragedetCompletedEventArgs> getBulkbrokeragedetCompleted {
-            add {
-                System.EventHandler<getBulkbrokeragedetCompletedEventArgs> inValue = this.abdn;
-                System.EventHandler<getBulkbrokeragedetCompletedEventArgs> comparand;
-                do
-                {
-                    comparand = inValue;
-                    System.EventHandler<getBulkbrokeragedetCompletedEventArgs> value2 = (System.EventHandler < getBulkbrokeragedetCompletedEventArgs >)System.Delegate.Combine(comparand, value);
-                    inValue = System.Threading.Interlocked.CompareExchange<System.EventHandler<getBulkbrokeragedetCompletedEventArgs>>(ref this.abdn, value2, comparand);
-                }
-                while ((object) inValue != (object) comparand);
-            }
-            remove {
-                System.EventHandler<getBulkbrokeragedetCompletedEventArgs> inValue = this.abdn;
-                System.EventHandler<getBulkbrokeragedetCompletedEventArgs> comparand;
-                do
-                {
-                    comparand = inValue;
-                    System.EventHandler<getBulkbrokeragedetCompletedEventArgs> value2 = (System.EventHandler<getBulkbrokeragedetCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-                    inValue = System.Threading.Interlocked.CompareExchange<System.EventHandler<getBulkbrokeragedetCompletedEventArgs>>(ref this.abdn, value2, comparand);
-                }
-                while ((object) inValue != (object) comparand);
-            }
-        }
+        public event System.EventHandler<getBulkbrokeragedetCompletedEventArgs> getBulkbrokeragedetCompleted;
         
         /// <summary>
         /// Same lock-free add/remove pattern, on its own backing field, for product completion.
         /// </summary>
-        public event System.EventHandler<getProductCompletedEventArgs> getProductCompleted {
-            add {
-                System.EventHandler<getProductCompletedEventArgs> inValue = this.abdo;
-                System.EventHandler<getProductCompletedEventArgs> comparand;
-                do
-                {
-                    comparand = inValue;
-                    System.EventHandler < getProductCompletedEventArgs >value2 = (System.EventHandler<getProductCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-                    inValue = System.Threading.Interlocked.CompareExchange<System.EventHandler<getProductCompletedEventArgs>>(ref this.abdo, value2, comparand);
-                }
-                while ((object)inValue != (object)comparand);
-            }
-            remove {
-                System.EventHandler<getProductCompletedEventArgs> inValue = this.abdo;
-                System.EventHandler<getProductCompletedEventArgs> comparand;
-                do
-                {
-                    comparand = inValue;
-                    System.EventHandler<getProductCompletedEventArgs> value2 = (System.EventHandler<getProductCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-                    inValue =
-                        System.Threading.Interlocked.CompareExchange<System.EventHandler<getProductCompletedEventArgs>>(ref this.abdo, value2, comparand);
-                }
-                while ((object)inValue != (object)comparand);
-            }
-        }
+        public event System.EventHandler<getProductCompletedEventArgs> getProductCompleted;
         
         /// <summary>
         /// Same lock-free add/remove pattern, on its own backing field, for square-off save

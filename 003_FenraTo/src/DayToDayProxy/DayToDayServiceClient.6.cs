@@ -64,187 +64,61 @@ namespace FenraTo.DayToDayProxy {
             }
         }
         
-        public event System.EventHandler<bentoclimarginformulaCompletedEventArgs> bentoclimarginformulaCompleted {
-            add {
-                this.abdv += value;
-            }
-            remove {
-                this.abdv -= value;
-            }
-        }
+        public event System.EventHandler<bentoclimarginformulaCompletedEventArgs> bentoclimarginformulaCompleted;
         
-        public event System.EventHandler<bentocliformulaCompletedEventArgs> bentocliformulaCompleted {
-            add {
-                this.abdw += value;
-            }
-            remove {
-                this.abdw -= value;
-            }
-        }
+        public event System.EventHandler<bentocliformulaCompletedEventArgs> bentocliformulaCompleted;
         
-        public event System.EventHandler<bentocliinsertCompletedEventArgs> bentocliinsertCompleted {
-            add {
-                this.abdx += value;
-            }
-            remove {
-                this.abdx -= value;
-            }
-        }
+        public event System.EventHandler<bentocliinsertCompletedEventArgs> bentocliinsertCompleted;
         
         /// <summary>
         /// These accessors take no lock. Adding and removing handlers for one event from several
         /// threads at once can lose an update, because += and -= are a read followed by a write.
         /// </summary>
-        public event System.EventHandler<AutobentransferCompletedEventArgs> AutobentransferCompleted {
-            add {
-                this.abdy += value;
-            }
-            remove {
-                this.abdy -= value;
-            }
-        }
+        public event System.EventHandler<AutobentransferCompletedEventArgs> AutobentransferCompleted;
         
-        public event System.EventHandler<AutobenformulaCompletedEventArgs> AutobenformulaCompleted {
-            add {
-                this.abdz += value;
-            }
-            remove {
-                this.abdz -= value;
-            }
-        }
+        public event System.EventHandler<AutobenformulaCompletedEventArgs> AutobenformulaCompleted;
         
         /// <summary>
         /// A screen that subscribes should unsubscribe when it closes. The client's field holds a
         /// reference to the handler's target, which keeps that screen alive as long as the client
         /// lives.
         /// </summary>
-        public event System.EventHandler<SaveAutobentransferCompletedEventArgs> SaveAutobentransferCompleted {
-            add {
-                this.abea += value;
-            }
-            remove {
-                this.abea -= value;
-            }
-        }
+        public event System.EventHandler<SaveAutobentransferCompletedEventArgs> SaveAutobentransferCompleted;
         
         /// <summary>
         /// This event is separate from getSettlementDetailsCompleted, so a handler on one does not
         /// fire for the other.
         /// </summary>
-        public event System.EventHandler<getSettlementCloseCompletedEventArgs> getSettlementCloseCompleted {
-            add {
-                this.abeb += value;
-            }
-            remove {
-                this.abeb -= value;
-            }
-        }
+        public event System.EventHandler<getSettlementCloseCompletedEventArgs> getSettlementCloseCompleted;
         
-        public event System.EventHandler<getSettlementDetailsCompletedEventArgs> getSettlementDetailsCompleted {
-            add {
-                this.abec += value;
-            }
-            remove {
-                this.abec -= value;
-            }
-        }
+        public event System.EventHandler<getSettlementDetailsCompletedEventArgs> getSettlementDetailsCompleted;
         
-        public event System.EventHandler<getLastChqNoWithDRCRCompletedEventArgs> getLastChqNoWithDRCRCompleted {
-            add {
-                this.abed += value;
-            }
-            remove {
-                this.abed -= value;
-            }
-        }
+        public event System.EventHandler<getLastChqNoWithDRCRCompletedEventArgs> getLastChqNoWithDRCRCompleted;
         
-        public event System.EventHandler<CashBankPayDetailsCompletedEventArgs> CashBankPayDetailsCompleted {
-            add {
-                this.abee += value;
-            }
-            remove {
-                this.abee -= value;
-            }
-        }
+        public event System.EventHandler<CashBankPayDetailsCompletedEventArgs> CashBankPayDetailsCompleted;
         
-        public event System.EventHandler<CashBankPaySearchCompletedEventArgs> CashBankPaySearchCompleted {
-            add {
-                this.abef += value;
-            }
-            remove {
-                this.abef -= value;
-            }
-        }
+        public event System.EventHandler<CashBankPaySearchCompletedEventArgs> CashBankPaySearchCompleted;
         
-        public event System.EventHandler<getCashBankEditCompletedEventArgs> getCashBankEditCompleted {
-            add {
-                this.abeg += value;
-            }
-            remove {
-                this.abeg -= value;
-            }
-        }
+        public event System.EventHandler<getCashBankEditCompletedEventArgs> getCashBankEditCompleted;
         
-        public event System.EventHandler<PersonalbalanceCompletedEventArgs> PersonalbalanceCompleted {
-            add {
-                this.abeh += value;
-            }
-            remove {
-                this.abeh -= value;
-            }
-        }
+        public event System.EventHandler<PersonalbalanceCompletedEventArgs> PersonalbalanceCompleted;
         
         /// <summary>
         /// This event is separate from JournalProcedureCompleted, even though both carry voucher
         /// procedure results.
         /// </summary>
-        public event System.EventHandler<CashBankProcedureCompletedEventArgs> CashBankProcedureCompleted {
-            add {
-                this.abei += value;
-            }
-            remove {
-                this.abei -= value;
-            }
-        }
+        public event System.EventHandler<CashBankProcedureCompletedEventArgs> CashBankProcedureCompleted;
         
-        public event System.EventHandler<JournalProcedureCompletedEventArgs> JournalProcedureCompleted {
-            add {
-                this.abej += value;
-            }
-            remove {
-                this.abej -= value;
-            }
-        }
+        public event System.EventHandler<JournalProcedureCompletedEventArgs> JournalProcedureCompleted;
         
-        public event System.EventHandler<getJournalEditCompletedEventArgs> getJournalEditCompleted {
-            add {
-                this.abek += value;
-            }
-            remove {
-                this.abek -= value;
-            }
-        }
+        public event System.EventHandler<getJournalEditCompletedEventArgs> getJournalEditCompleted;
         
-        public event System.EventHandler<fnVoucherClientValidateCompletedEventArgs> fnVoucherClientValidateCompleted {
-            add {
-                this.abel += value;
-            }
-            remove {
-                this.abel -= value;
-            }
-        }
+        public event System.EventHandler<fnVoucherClientValidateCompletedEventArgs> fnVoucherClientValidateCompleted;
         
         /// <summary>
         /// This is the last completion event. Each event pairs with its own EventArgs type, so a
         /// handler's signature must match that type exactly.
         /// </summary>
-        public event System.EventHandler<showcashCompletedEventArgs> showcashCompleted {
-            add {
-                this.abem += value;
-            }
-            remove {
-                this.abem -= value;
-            }
-        }
+        public event System.EventHandler<showcashCompletedEventArgs> showcashCompleted;
     }
 }

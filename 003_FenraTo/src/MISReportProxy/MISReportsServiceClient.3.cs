@@ -365,67 +365,12 @@ namespace FenraTo.MISReportProxy {
         /// once could each combine against the same old value, and one handler would be silently
         /// lost.
         /// </summary>
-        public event System.EventHandler<getSettlementDetailsCompletedEventArgs> getSettlementDetailsCompleted {
-            add {
-                System.EventHandler<getSettlementDetailsCompletedEventArgs> inValue = this.acvr;
-                System.EventHandler<getSettlementDetailsCompletedEventArgs> comparand;
-                // The loop repeats until CompareExchange returns the snapshot it was given, which
-                // means no other thread changed the field between the read and the swap. Delegates
-                // are immutable, so a stale combined value can simply be discarded and rebuilt on
-                // the next pass.
-                do {
-                    comparand = inValue;
-                    // Delegate.Combine with a null snapshot returns the new handler alone, so the
-                    // first subscriber needs no special case. Combining a null handler leaves the
-                    // list unchanged.
-                    System.EventHandler<getSettlementDetailsCompletedEventArgs> value2 = ((System.EventHandler<getSettlementDetailsCompletedEventArgs>)(System.Delegate.Combine(comparand, value)));
-                    inValue = System.Threading.Interlocked.CompareExchange(ref this.acvr, value2, comparand);
-                } while ((object)inValue != (object)comparand);
-            }
-            // Mirror of the add accessor. Delegate.Remove takes off only the last matching
-            // occurrence, so a handler added twice needs two removals. Removing a handler that was
-            // never added leaves the list unchanged and still exits after one pass.
-            remove {
-                System.EventHandler<getSettlementDetailsCompletedEventArgs> inValue = this.acvr;
-                System.EventHandler<getSettlementDetailsCompletedEventArgs> comparand;
-                do {
-                    comparand = inValue;
-                    // If the last handler is removed, Delegate.Remove returns null and the field
-                    // becomes null. Any code that raises this event has to check for null first.
-                    System.EventHandler<getSettlementDetailsCompletedEventArgs> value2 = ((System.EventHandler<getSettlementDetailsCompletedEventArgs>)(System.Delegate.Remove(comparand, value)));
-                    inValue = System.Threading.Interlocked.CompareExchange(ref this.acvr, value2, comparand);
-                } while ((object)inValue != (object)comparand);
-            }
-        }
+        public event System.EventHandler<getSettlementDetailsCompletedEventArgs> getSettlementDetailsCompleted;
         
         /// <summary>
         /// Same lock-free pattern as the settlement event, but on its own backing field. Keep the
         /// two fields separate, or the subscribers of one event would be fired for the other.
         /// </summary>
-        public event System.EventHandler<SebiReportSaveCompletedEventArgs> SebiReportSaveCompleted {
-            add {
-                System.EventHandler<SebiReportSaveCompletedEventArgs> inValue = this.acvs;
-                System.EventHandler<SebiReportSaveCompletedEventArgs> comparand;
-                do {
-                    comparand = inValue;
-                    System.EventHandler<SebiReportSaveCompletedEventArgs> value2 = ((System.EventHandler<SebiReportSaveCompletedEventArgs>)(System.Delegate.Combine(comparand, value)));
-                    // The swap succeeds only while the backing field still equals the snapshot
-                    // taken at the top of this pass. Otherwise inValue carries the newer list into
-                    // the next pass.
-                    inValue = System.Threading.Interlocked.CompareExchange(ref this.acvs, value2, comparand);
-                } while ((object)inValue != (object)comparand);
-            }
-            remove {
-                System.EventHandler<SebiReportSaveCompletedEventArgs> inValue = this.acvs;
-                System.EventHandler<SebiReportSaveCompletedEventArgs> comparand;
-                do {
-                    comparand = inValue;
-                    System.EventHandler<SebiReportSaveCompletedEventArgs> value2 = ((System.EventHandler<SebiReportSaveCompletedEventArgs>)(System.Delegate.Remove(comparand, value)));
-                    // Retries only under contention. The first pass succeeds when no other thread
-                    // touched the field in the meantime.
-                    inValue = System.Threading.Interlocked.CompareExchange(ref this.acvs, value2, comparand);
-                } while ((object)inValue != (object)comparand);
-            }
-        }
+        public event System.EventHandler<SebiReportSaveCompletedEventArgs> SebiReportSaveCompleted;
     }
 }

@@ -12,13 +12,7 @@ namespace FenraTo.MainReportProxy
         /// Subscribing and unsubscribing change only that field, so the code that raises the event
         /// must read the same field.
         /// </summary>
-        public event EventHandler<SetPaymentBatchReInitilizaionCompletedEventArgs> SetPaymentBatchReInitilizaionCompleted
-        {
-            // Handlers are combined with +=. Adding the same handler twice makes it run twice per
-            // completion, and -= removes only one of the copies.
-            add { abzb += value; }
-            remove { abzb -= value; }
-        }
+        public event EventHandler<SetPaymentBatchReInitilizaionCompletedEventArgs> SetPaymentBatchReInitilizaionCompleted;
 
         /// <summary>
         /// Backed by abzc. Keep the pairing of each event with its own field unique, or one
@@ -33,39 +27,23 @@ namespace FenraTo.MainReportProxy
         /// <summary>
         /// Backed by abzd.
         /// </summary>
-        public event EventHandler<getPreFinancialYearCompletedEventArgs> getPreFinancialYearCompleted
-        {
-            add { abzd += value; }
-            remove { abzd -= value; }
-        }
+        public event EventHandler<getPreFinancialYearCompletedEventArgs> getPreFinancialYearCompleted;
 
         /// <summary>
         /// Backed by abze.
         /// </summary>
-        public event EventHandler<SaveActiveflagCompletedEventArgs> SaveActiveflagCompleted
-        {
-            add { abze += value; }
-            remove { abze -= value; }
-        }
+        public event EventHandler<SaveActiveflagCompletedEventArgs> SaveActiveflagCompleted;
 
         /// <summary>
         /// Backed by abzf.
         /// </summary>
-        public event EventHandler<GetRolesDetailsCompletedEventArgs> GetRolesDetailsCompleted
-        {
-            add { abzf += value; }
-            remove { abzf -= value; }
-        }
+        public event EventHandler<GetRolesDetailsCompletedEventArgs> GetRolesDetailsCompleted;
 
         /// <summary>
         /// Backed by abzg. No Async starter for this event appears in this part of the class, so
         /// nothing here raises it.
         /// </summary>
-        public event EventHandler<getSYDALIASuperSaverCompletedEventArgs> getSYDALIASuperSaverCompleted
-        {
-            add { abzg += value; }
-            remove { abzg -= value; }
-        }
+        public event EventHandler<getSYDALIASuperSaverCompletedEventArgs> getSYDALIASuperSaverCompleted;
 
         /// <summary>
         /// Starts the settlement-master request on the thread pool. userState is carried through

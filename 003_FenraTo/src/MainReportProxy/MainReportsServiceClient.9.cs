@@ -49,73 +49,25 @@ namespace FenraTo.MainReportProxy {
             add { abvu += value; }
             remove { abvu -= value; }
         }
-        public event System.EventHandler<getBalanceSheetCompletedEventArgs> getBalanceSheetCompleted {
-            add { abvv += value; }
-            remove { abvv -= value; }
-        }
-        public event System.EventHandler<getProfitlossCompletedEventArgs> getProfitlossCompleted {
-            add { abvw += value; }
-            remove { abvw -= value; }
-        }
-        public event System.EventHandler<getSttClientSearchCompletedEventArgs> getSttClientSearchCompleted {
-            add { abvx += value; }
-            remove { abvx -= value; }
-        }
-        public event System.EventHandler<getCourierMasterSearchCompletedEventArgs> getCourierMasterSearchCompleted {
-            add { abvy += value; }
-            remove { abvy -= value; }
-        }
-        public event System.EventHandler<getDebitCreditNoteDetailsCompletedEventArgs> getDebitCreditNoteDetailsCompleted {
-            add { abvz += value; }
-            remove { abvz -= value; }
-        }
-        public event System.EventHandler<getCashBankClientCompletedEventArgs> getCashBankClientCompleted {
-            add { abwa += value; }
-            remove { abwa -= value; }
-        }
-        public event System.EventHandler<FinancedigitalclifilterCompletedEventArgs> FinancedigitalclifilterCompleted {
-            add { abwb += value; }
-            remove { abwb -= value; }
-        }
-        public event System.EventHandler<GetFinanceDematConfDetailsCompletedEventArgs> GetFinanceDematConfDetailsCompleted {
-            add { abwc += value; }
-            remove { abwc -= value; }
-        }
-        public event System.EventHandler<getClientPrintInformationCompletedEventArgs> getClientPrintInformationCompleted {
-            add { abwd += value; }
-            remove { abwd -= value; }
-        }
-        public event System.EventHandler<getClientEmailInformationCompletedEventArgs> getClientEmailInformationCompleted {
-            add { abwe += value; }
-            remove { abwe -= value; }
-        }
-        public event System.EventHandler<getClientFDInformationCompletedEventArgs> getClientFDInformationCompleted {
-            add { abwf += value; }
-            remove { abwf -= value; }
-        }
-        public event System.EventHandler<GetHoldingStatementDetailsCompletedEventArgs> GetHoldingStatementDetailsCompleted {
-            add { abwg += value; }
-            remove { abwg -= value; }
-        }
-        public event System.EventHandler<DematTransactionReconciliationCompletedEventArgs> DematTransactionReconciliationCompleted {
-            add { abwh += value; }
-            remove { abwh -= value; }
-        }
+        public event System.EventHandler<getBalanceSheetCompletedEventArgs> getBalanceSheetCompleted;
+        public event System.EventHandler<getProfitlossCompletedEventArgs> getProfitlossCompleted;
+        public event System.EventHandler<getSttClientSearchCompletedEventArgs> getSttClientSearchCompleted;
+        public event System.EventHandler<getCourierMasterSearchCompletedEventArgs> getCourierMasterSearchCompleted;
+        public event System.EventHandler<getDebitCreditNoteDetailsCompletedEventArgs> getDebitCreditNoteDetailsCompleted;
+        public event System.EventHandler<getCashBankClientCompletedEventArgs> getCashBankClientCompleted;
+        public event System.EventHandler<FinancedigitalclifilterCompletedEventArgs> FinancedigitalclifilterCompleted;
+        public event System.EventHandler<GetFinanceDematConfDetailsCompletedEventArgs> GetFinanceDematConfDetailsCompleted;
+        public event System.EventHandler<getClientPrintInformationCompletedEventArgs> getClientPrintInformationCompleted;
+        public event System.EventHandler<getClientEmailInformationCompletedEventArgs> getClientEmailInformationCompleted;
+        public event System.EventHandler<getClientFDInformationCompletedEventArgs> getClientFDInformationCompleted;
+        public event System.EventHandler<GetHoldingStatementDetailsCompletedEventArgs> GetHoldingStatementDetailsCompleted;
+        public event System.EventHandler<DematTransactionReconciliationCompletedEventArgs> DematTransactionReconciliationCompleted;
         /// <summary>
         /// ContractregisterCompleted and getDosContractregisterCompleted are separate events with
         /// separate fields, so a handler subscribed to one is never called for the other.
         /// </summary>
-        public event System.EventHandler<ContractregisterCompletedEventArgs> ContractregisterCompleted {
-            add { abwi += value; }
-            remove { abwi -= value; }
-        }
-        public event System.EventHandler<getDosContractregisterCompletedEventArgs> getDosContractregisterCompleted {
-            add { abwj += value; }
-            remove { abwj -= value; }
-        }
-        public event System.EventHandler<getCBCodeCompletedEventArgs> getCBCodeCompleted {
-            add { abwk += value; }
-            remove { abwk -= value; }
-        }
+        public event System.EventHandler<ContractregisterCompletedEventArgs> ContractregisterCompleted;
+        public event System.EventHandler<getDosContractregisterCompletedEventArgs> getDosContractregisterCompleted;
+        public event System.EventHandler<getCBCodeCompletedEventArgs> getCBCodeCompleted;
     }
 }

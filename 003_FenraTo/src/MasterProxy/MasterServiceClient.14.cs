@@ -37,70 +37,19 @@ namespace FenraTo.MasterProxy {
         /// detach at the same time without losing a handler. The matching remove must name the same
         /// field as its add, or detaching would miss the handler.
         /// </summary>
-        public event System.EventHandler<GetBeneficiaryMasterCompletedEventArgs> GetBeneficiaryMasterCompleted {
-            add {
-                // The subscribe flag picks Combine. Swapping it with the remove accessor's flag
-                // would turn subscribing into unsubscribing.
-                UpdateHandler(ref this.acft, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acft, value, false);
-            }
-        }
+        public event System.EventHandler<GetBeneficiaryMasterCompletedEventArgs> GetBeneficiaryMasterCompleted;
 
-        public event System.EventHandler<BeneficiaryMasterDetailsCompletedEventArgs> BeneficiaryMasterDetailsCompleted {
-            add {
-                UpdateHandler(ref this.acfu, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acfu, value, false);
-            }
-        }
+        public event System.EventHandler<BeneficiaryMasterDetailsCompletedEventArgs> BeneficiaryMasterDetailsCompleted;
 
-        public event System.EventHandler<GetBeneficiaryDetailsCompletedEventArgs> GetBeneficiaryDetailsCompleted {
-            add {
-                UpdateHandler(ref this.acfv, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acfv, value, false);
-            }
-        }
+        public event System.EventHandler<GetBeneficiaryDetailsCompletedEventArgs> GetBeneficiaryDetailsCompleted;
 
-        public event System.EventHandler<SearchBeneficiaryMasterCompletedEventArgs> SearchBeneficiaryMasterCompleted {
-            add {
-                UpdateHandler(ref this.acfw, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acfw, value, false);
-            }
-        }
+        public event System.EventHandler<SearchBeneficiaryMasterCompletedEventArgs> SearchBeneficiaryMasterCompleted;
 
-        public event System.EventHandler<getCTCLterminalDetailsCompletedEventArgs> getCTCLterminalDetailsCompleted {
-            add {
-                UpdateHandler(ref this.acfx, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acfx, value, false);
-            }
-        }
+        public event System.EventHandler<getCTCLterminalDetailsCompletedEventArgs> getCTCLterminalDetailsCompleted;
 
-        public event System.EventHandler<ExProcCTCLterminalCompletedEventArgs> ExProcCTCLterminalCompleted {
-            add {
-                UpdateHandler(ref this.acfy, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acfy, value, false);
-            }
-        }
+        public event System.EventHandler<ExProcCTCLterminalCompletedEventArgs> ExProcCTCLterminalCompleted;
 
-        public event System.EventHandler<GetDosCTCLTerminalCompletedEventArgs> GetDosCTCLTerminalCompleted {
-            add {
-                UpdateHandler(ref this.acfz, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acfz, value, false);
-            }
-        }
+        public event System.EventHandler<GetDosCTCLTerminalCompletedEventArgs> GetDosCTCLTerminalCompleted;
 
         public event System.EventHandler<getDirectClientMasterDetailsCompletedEventArgs> getDirectClientMasterDetailsCompleted {
             add {
@@ -111,121 +60,30 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        public event System.EventHandler<GetDiectDPmasterCompletedEventArgs> GetDiectDPmasterCompleted {
-            add {
-                UpdateHandler(ref this.acgb, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgb, value, false);
-            }
-        }
+        public event System.EventHandler<GetDiectDPmasterCompletedEventArgs> GetDiectDPmasterCompleted;
 
-        public event System.EventHandler<GetMainClientCompletedEventArgs> GetMainClientCompleted {
-            add {
-                UpdateHandler(ref this.acgc, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgc, value, false);
-            }
-        }
+        public event System.EventHandler<GetMainClientCompletedEventArgs> GetMainClientCompleted;
 
-        public event System.EventHandler<GetInstitutionalClientCompletedEventArgs> GetInstitutionalClientCompleted {
-            add {
-                UpdateHandler(ref this.acgd, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgd, value, false);
-            }
-        }
+        public event System.EventHandler<GetInstitutionalClientCompletedEventArgs> GetInstitutionalClientCompleted;
 
-        public event System.EventHandler<ExProcDirectClientMastCompletedEventArgs> ExProcDirectClientMastCompleted {
-            add {
-                UpdateHandler(ref this.acge, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acge, value, false);
-            }
-        }
+        public event System.EventHandler<ExProcDirectClientMastCompletedEventArgs> ExProcDirectClientMastCompleted;
 
-        public event System.EventHandler<GetDosDirectClientMasterCompletedEventArgs> GetDosDirectClientMasterCompleted {
-            add {
-                UpdateHandler(ref this.acgf, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgf, value, false);
-            }
-        }
+        public event System.EventHandler<GetDosDirectClientMasterCompletedEventArgs> GetDosDirectClientMasterCompleted;
 
-        public event System.EventHandler<GetCommodityTurnOverViewCompletedEventArgs> GetCommodityTurnOverViewCompleted {
-            add {
-                UpdateHandler(ref this.acgg, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgg, value, false);
-            }
-        }
+        public event System.EventHandler<GetCommodityTurnOverViewCompletedEventArgs> GetCommodityTurnOverViewCompleted;
 
-        public event System.EventHandler<GetCommodityTurnOverBrowseCompletedEventArgs> GetCommodityTurnOverBrowseCompleted {
-            add {
-                UpdateHandler(ref this.acgh, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgh, value, false);
-            }
-        }
+        public event System.EventHandler<GetCommodityTurnOverBrowseCompletedEventArgs> GetCommodityTurnOverBrowseCompleted;
 
-        public event System.EventHandler<GetCommodityTurnOverExtraDetailCompletedEventArgs> GetCommodityTurnOverExtraDetailCompleted {
-            add {
-                UpdateHandler(ref this.acgi, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgi, value, false);
-            }
-        }
+        public event System.EventHandler<GetCommodityTurnOverExtraDetailCompletedEventArgs> GetCommodityTurnOverExtraDetailCompleted;
 
-        public event System.EventHandler<GetCommodityTurnOverUpdateCompletedEventArgs> GetCommodityTurnOverUpdateCompleted {
-            add {
-                UpdateHandler(ref this.acgj, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgj, value, false);
-            }
-        }
+        public event System.EventHandler<GetCommodityTurnOverUpdateCompletedEventArgs> GetCommodityTurnOverUpdateCompleted;
 
-        public event System.EventHandler<GetCommoditySpecificViewCompletedEventArgs> GetCommoditySpecificViewCompleted {
-            add {
-                UpdateHandler(ref this.acgk, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgk, value, false);
-            }
-        }
+        public event System.EventHandler<GetCommoditySpecificViewCompletedEventArgs> GetCommoditySpecificViewCompleted;
 
-        public event System.EventHandler<GetCommoditySpecificBrowseCompletedEventArgs> GetCommoditySpecificBrowseCompleted {
-            add {
-                UpdateHandler(ref this.acgl, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgl, value, false);
-            }
-        }
+        public event System.EventHandler<GetCommoditySpecificBrowseCompletedEventArgs> GetCommoditySpecificBrowseCompleted;
 
-        public event System.EventHandler<GetCommoditySpecificExtraDetailCompletedEventArgs> GetCommoditySpecificExtraDetailCompleted {
-            add {
-                UpdateHandler(ref this.acgm, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgm, value, false);
-            }
-        }
+        public event System.EventHandler<GetCommoditySpecificExtraDetailCompletedEventArgs> GetCommoditySpecificExtraDetailCompleted;
 
-        public event System.EventHandler<GetCommoditySpecificUpdateCompletedEventArgs> GetCommoditySpecificUpdateCompleted {
-            add {
-                UpdateHandler(ref this.acgn, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acgn, value, false);
-            }
-        }
+        public event System.EventHandler<GetCommoditySpecificUpdateCompletedEventArgs> GetCommoditySpecificUpdateCompleted;
     }
 }

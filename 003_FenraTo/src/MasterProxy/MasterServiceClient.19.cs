@@ -42,123 +42,56 @@ namespace FenraTo.MasterProxy {
         /// Each event keeps its own private backing field, so subscribers to one operation are
         /// never called when another operation finishes.
         /// </summary>
-        public event System.EventHandler<SetCourierMasterCompletedEventArgs> SetCourierMasterCompleted {
-            // Adding the same handler twice makes it run twice per completion.
-            add { CombineCompletedHandler(ref acjt, value); }
-            remove { RemoveCompletedHandler(ref acjt, value); }
-        }
+        public event System.EventHandler<SetCourierMasterCompletedEventArgs> SetCourierMasterCompleted;
 
-        public event System.EventHandler<GetSubfamilyCompletedEventArgs> GetSubfamilyCompleted {
-            add { CombineCompletedHandler(ref acju, value); }
-            remove { RemoveCompletedHandler(ref acju, value); }
-        }
+        public event System.EventHandler<GetSubfamilyCompletedEventArgs> GetSubfamilyCompleted;
 
-        public event System.EventHandler<GetSubGroupMasterCompletedEventArgs> GetSubGroupMasterCompleted {
-            add { CombineCompletedHandler(ref acjv, value); }
-            remove { RemoveCompletedHandler(ref acjv, value); }
-        }
+        public event System.EventHandler<GetSubGroupMasterCompletedEventArgs> GetSubGroupMasterCompleted;
 
-        public event System.EventHandler<SetSubGroupMasterCompletedEventArgs> SetSubGroupMasterCompleted {
-            add { CombineCompletedHandler(ref acjw, value); }
-            remove { RemoveCompletedHandler(ref acjw, value); }
-        }
+        public event System.EventHandler<SetSubGroupMasterCompletedEventArgs> SetSubGroupMasterCompleted;
 
         /// <summary>
         /// The lower-case event name is kept as it stands; renaming it would break every screen
         /// that subscribes by this name.
         /// </summary>
-        public event System.EventHandler<getSubGroupMasterSearchCompletedEventArgs> getSubGroupMasterSearchCompleted {
-            add { CombineCompletedHandler(ref acjx, value); }
-            remove { RemoveCompletedHandler(ref acjx, value); }
-        }
+        public event System.EventHandler<getSubGroupMasterSearchCompletedEventArgs> getSubGroupMasterSearchCompleted;
 
-        public event System.EventHandler<GetAnalystMasterCompletedEventArgs> GetAnalystMasterCompleted {
-            add { CombineCompletedHandler(ref acjy, value); }
-            remove { RemoveCompletedHandler(ref acjy, value); }
-        }
+        public event System.EventHandler<GetAnalystMasterCompletedEventArgs> GetAnalystMasterCompleted;
 
-        public event System.EventHandler<SetAnalystMasterCompletedEventArgs> SetAnalystMasterCompleted {
-            add { CombineCompletedHandler(ref acjz, value); }
-            remove { RemoveCompletedHandler(ref acjz, value); }
-        }
+        public event System.EventHandler<SetAnalystMasterCompletedEventArgs> SetAnalystMasterCompleted;
 
-        public event System.EventHandler<GetScripAnalystMasterCompletedEventArgs> GetScripAnalystMasterCompleted {
-            add { CombineCompletedHandler(ref acka, value); }
-            remove { RemoveCompletedHandler(ref acka, value); }
-        }
+        public event System.EventHandler<GetScripAnalystMasterCompletedEventArgs> GetScripAnalystMasterCompleted;
 
-        public event System.EventHandler<SetScripAnalystCompletedEventArgs> SetScripAnalystCompleted {
-            add { CombineCompletedHandler(ref ackb, value); }
-            remove { RemoveCompletedHandler(ref ackb, value); }
-        }
+        public event System.EventHandler<SetScripAnalystCompletedEventArgs> SetScripAnalystCompleted;
 
         /// <summary>
         /// The three query events below each keep a separate field, so a screen waiting on details
         /// is not told when a view or update call completes.
         /// </summary>
-        public event System.EventHandler<GetQueryFIICheckGet_DetailsCompletedEventArgs> GetQueryFIICheckGet_DetailsCompleted {
-            add { CombineCompletedHandler(ref ackc, value); }
-            remove { RemoveCompletedHandler(ref ackc, value); }
-        }
+        public event System.EventHandler<GetQueryFIICheckGet_DetailsCompletedEventArgs> GetQueryFIICheckGet_DetailsCompleted;
 
-        public event System.EventHandler<GetQueryFIIConfMasterViewCompletedEventArgs> GetQueryFIIConfMasterViewCompleted {
-            add { CombineCompletedHandler(ref ackd, value); }
-            remove { RemoveCompletedHandler(ref ackd, value); }
-        }
+        public event System.EventHandler<GetQueryFIIConfMasterViewCompletedEventArgs> GetQueryFIIConfMasterViewCompleted;
 
-        public event System.EventHandler<GetQueryFIIConfMasterUpdateCompletedEventArgs> GetQueryFIIConfMasterUpdateCompleted {
-            add { CombineCompletedHandler(ref acke, value); }
-            remove { RemoveCompletedHandler(ref acke, value); }
-        }
+        public event System.EventHandler<GetQueryFIIConfMasterUpdateCompletedEventArgs> GetQueryFIIConfMasterUpdateCompleted;
 
-        public event System.EventHandler<SearchQueryFIIConfMasterCompletedEventArgs> SearchQueryFIIConfMasterCompleted {
-            add { CombineCompletedHandler(ref ackf, value); }
-            remove { RemoveCompletedHandler(ref ackf, value); }
-        }
+        public event System.EventHandler<SearchQueryFIIConfMasterCompletedEventArgs> SearchQueryFIIConfMasterCompleted;
 
-        public event System.EventHandler<GetZoneDetailsCompletedEventArgs> GetZoneDetailsCompleted {
-            add { CombineCompletedHandler(ref ackg, value); }
-            remove { RemoveCompletedHandler(ref ackg, value); }
-        }
+        public event System.EventHandler<GetZoneDetailsCompletedEventArgs> GetZoneDetailsCompleted;
 
-        public event System.EventHandler<GetZonalCompletedEventArgs> GetZonalCompleted {
-            add { CombineCompletedHandler(ref ackh, value); }
-            remove { RemoveCompletedHandler(ref ackh, value); }
-        }
+        public event System.EventHandler<GetZonalCompletedEventArgs> GetZonalCompleted;
 
-        public event System.EventHandler<GetIntroducerMasterCompletedEventArgs> GetIntroducerMasterCompleted {
-            add { CombineCompletedHandler(ref acki, value); }
-            remove { RemoveCompletedHandler(ref acki, value); }
-        }
+        public event System.EventHandler<GetIntroducerMasterCompletedEventArgs> GetIntroducerMasterCompleted;
 
-        public event System.EventHandler<SetIntroducerMasterCompletedEventArgs> SetIntroducerMasterCompleted {
-            add { CombineCompletedHandler(ref ackj, value); }
-            remove { RemoveCompletedHandler(ref ackj, value); }
-        }
+        public event System.EventHandler<SetIntroducerMasterCompletedEventArgs> SetIntroducerMasterCompleted;
 
-        public event System.EventHandler<GetTeamLeaderMasterCompletedEventArgs> GetTeamLeaderMasterCompleted {
-            add { CombineCompletedHandler(ref ackk, value); }
-            remove { RemoveCompletedHandler(ref ackk, value); }
-        }
+        public event System.EventHandler<GetTeamLeaderMasterCompletedEventArgs> GetTeamLeaderMasterCompleted;
 
-        public event System.EventHandler<SetTeamLeaderMasterCompletedEventArgs> SetTeamLeaderMasterCompleted {
-            add { CombineCompletedHandler(ref ackl, value); }
-            remove { RemoveCompletedHandler(ref ackl, value); }
-        }
+        public event System.EventHandler<SetTeamLeaderMasterCompletedEventArgs> SetTeamLeaderMasterCompleted;
 
-        public event System.EventHandler<GetReferenceMasterCompletedEventArgs> GetReferenceMasterCompleted {
-            add { CombineCompletedHandler(ref ackm, value); }
-            remove { RemoveCompletedHandler(ref ackm, value); }
-        }
+        public event System.EventHandler<GetReferenceMasterCompletedEventArgs> GetReferenceMasterCompleted;
 
-        public event System.EventHandler<GenerateRefStateListCompletedEventArgs> GenerateRefStateListCompleted {
-            add { CombineCompletedHandler(ref ackn, value); }
-            remove { RemoveCompletedHandler(ref ackn, value); }
-        }
+        public event System.EventHandler<GenerateRefStateListCompletedEventArgs> GenerateRefStateListCompleted;
 
-        public event System.EventHandler<SetReferenceMasterCompletedEventArgs> SetReferenceMasterCompleted {
-            add { CombineCompletedHandler(ref acko, value); }
-            remove { RemoveCompletedHandler(ref acko, value); }
-        }
+        public event System.EventHandler<SetReferenceMasterCompletedEventArgs> SetReferenceMasterCompleted;
     }
 }

@@ -9,98 +9,29 @@ namespace FenraTo.MasterProxy {
         /// with its own backing field. A new event needs its own field; sharing a field would mix
         /// handler lists whose argument types differ.
         /// </summary>
-        public event System.EventHandler<getMasterDetailsCompletedEventArgs> getMasterDetailsCompleted {
-            add { AddCompletedHandler(ref acpa, value); }
-            remove { RemoveCompletedHandler(ref acpa, value); }
-        }
-        public event System.EventHandler<getBenMasterDetailsCompletedEventArgs> getBenMasterDetailsCompleted {
-            add { AddCompletedHandler(ref acpb, value); }
-            remove { RemoveCompletedHandler(ref acpb, value); }
-        }
-        public event System.EventHandler<getSubBrokerDetailsCompletedEventArgs> getSubBrokerDetailsCompleted {
-            add { AddCompletedHandler(ref acpc, value); }
-            remove { RemoveCompletedHandler(ref acpc, value); }
-        }
-        public event System.EventHandler<getGroupMasterDetailCompletedEventArgs> getGroupMasterDetailCompleted {
-            add { AddCompletedHandler(ref acpd, value); }
-            remove { RemoveCompletedHandler(ref acpd, value); }
-        }
-        public event System.EventHandler<getGroupingDetailsCompletedEventArgs> getGroupingDetailsCompleted {
-            add { AddCompletedHandler(ref acpe, value); }
-            remove { RemoveCompletedHandler(ref acpe, value); }
-        }
-        public event System.EventHandler<getOtherDetailsMasterCompletedEventArgs> getOtherDetailsMasterCompleted {
-            add { AddCompletedHandler(ref acpf, value); }
-            remove { RemoveCompletedHandler(ref acpf, value); }
-        }
-        public event System.EventHandler<getFirmBehaviourCompletedEventArgs> getFirmBehaviourCompleted {
-            add { AddCompletedHandler(ref acpg, value); }
-            remove { RemoveCompletedHandler(ref acpg, value); }
-        }
-        public event System.EventHandler<getLabelidentifierCompletedEventArgs> getLabelidentifierCompleted {
-            add { AddCompletedHandler(ref acph, value); }
-            remove { RemoveCompletedHandler(ref acph, value); }
-        }
-        public event System.EventHandler<getEditRecCompletedEventArgs> getEditRecCompleted {
-            add { AddCompletedHandler(ref acpi, value); }
-            remove { RemoveCompletedHandler(ref acpi, value); }
-        }
-        public event System.EventHandler<DematMasterCheckCompletedEventArgs> DematMasterCheckCompleted {
-            add { AddCompletedHandler(ref acpj, value); }
-            remove { RemoveCompletedHandler(ref acpj, value); }
-        }
-        public event System.EventHandler<getDuplicateClientCompletedEventArgs> getDuplicateClientCompleted {
-            add { AddCompletedHandler(ref acpk, value); }
-            remove { RemoveCompletedHandler(ref acpk, value); }
-        }
-        public event System.EventHandler<getDuplicatePanCardCompletedEventArgs> getDuplicatePanCardCompleted {
-            add { AddCompletedHandler(ref acpl, value); }
-            remove { RemoveCompletedHandler(ref acpl, value); }
-        }
-        public event System.EventHandler<getDuplicateTerminalCompletedEventArgs> getDuplicateTerminalCompleted {
-            add { AddCompletedHandler(ref acpm, value); }
-            remove { RemoveCompletedHandler(ref acpm, value); }
-        }
-        public event System.EventHandler<getJointHolderDetailsCompletedEventArgs> getJointHolderDetailsCompleted {
-            add { AddCompletedHandler(ref acpn, value); }
-            remove { RemoveCompletedHandler(ref acpn, value); }
-        }
-        public event System.EventHandler<getClientCodeTermcodeCompletedEventArgs> getClientCodeTermcodeCompleted {
-            add { AddCompletedHandler(ref acpo, value); }
-            remove { RemoveCompletedHandler(ref acpo, value); }
-        }
-        public event System.EventHandler<getFatcaDetailsCompletedEventArgs> getFatcaDetailsCompleted {
-            add { AddCompletedHandler(ref acpp, value); }
-            remove { RemoveCompletedHandler(ref acpp, value); }
-        }
-        public event System.EventHandler<GetScanImageCompletedEventArgs> GetScanImageCompleted {
-            add { AddCompletedHandler(ref acpq, value); }
-            remove { RemoveCompletedHandler(ref acpq, value); }
-        }
-        public event System.EventHandler<getCentralKycDetailsCompletedEventArgs> getCentralKycDetailsCompleted {
-            add { AddCompletedHandler(ref acpr, value); }
-            remove { RemoveCompletedHandler(ref acpr, value); }
-        }
-        public event System.EventHandler<getScanUploadMasterDetailsCompletedEventArgs> getScanUploadMasterDetailsCompleted {
-            add { AddCompletedHandler(ref acps, value); }
-            remove { RemoveCompletedHandler(ref acps, value); }
-        }
-        public event System.EventHandler<UdateScanUploadCompletedEventArgs> UdateScanUploadCompleted {
-            add { AddCompletedHandler(ref acpt, value); }
-            remove { RemoveCompletedHandler(ref acpt, value); }
-        }
-        public event System.EventHandler<GetScanUploadImageCompletedEventArgs> GetScanUploadImageCompleted {
-            add { AddCompletedHandler(ref acpu, value); }
-            remove { RemoveCompletedHandler(ref acpu, value); }
-        }
-        public event System.EventHandler<GetScanImageDetailsCompletedEventArgs> GetScanImageDetailsCompleted {
-            add { AddCompletedHandler(ref acpv, value); }
-            remove { RemoveCompletedHandler(ref acpv, value); }
-        }
-        public event System.EventHandler<getSubBrokMasterDetailCompletedEventArgs> getSubBrokMasterDetailCompleted {
-            add { AddCompletedHandler(ref acpw, value); }
-            remove { RemoveCompletedHandler(ref acpw, value); }
-        }
+        public event System.EventHandler<getMasterDetailsCompletedEventArgs> getMasterDetailsCompleted;
+        public event System.EventHandler<getBenMasterDetailsCompletedEventArgs> getBenMasterDetailsCompleted;
+        public event System.EventHandler<getSubBrokerDetailsCompletedEventArgs> getSubBrokerDetailsCompleted;
+        public event System.EventHandler<getGroupMasterDetailCompletedEventArgs> getGroupMasterDetailCompleted;
+        public event System.EventHandler<getGroupingDetailsCompletedEventArgs> getGroupingDetailsCompleted;
+        public event System.EventHandler<getOtherDetailsMasterCompletedEventArgs> getOtherDetailsMasterCompleted;
+        public event System.EventHandler<getFirmBehaviourCompletedEventArgs> getFirmBehaviourCompleted;
+        public event System.EventHandler<getLabelidentifierCompletedEventArgs> getLabelidentifierCompleted;
+        public event System.EventHandler<getEditRecCompletedEventArgs> getEditRecCompleted;
+        public event System.EventHandler<DematMasterCheckCompletedEventArgs> DematMasterCheckCompleted;
+        public event System.EventHandler<getDuplicateClientCompletedEventArgs> getDuplicateClientCompleted;
+        public event System.EventHandler<getDuplicatePanCardCompletedEventArgs> getDuplicatePanCardCompleted;
+        public event System.EventHandler<getDuplicateTerminalCompletedEventArgs> getDuplicateTerminalCompleted;
+        public event System.EventHandler<getJointHolderDetailsCompletedEventArgs> getJointHolderDetailsCompleted;
+        public event System.EventHandler<getClientCodeTermcodeCompletedEventArgs> getClientCodeTermcodeCompleted;
+        public event System.EventHandler<getFatcaDetailsCompletedEventArgs> getFatcaDetailsCompleted;
+        public event System.EventHandler<GetScanImageCompletedEventArgs> GetScanImageCompleted;
+        public event System.EventHandler<getCentralKycDetailsCompletedEventArgs> getCentralKycDetailsCompleted;
+        public event System.EventHandler<getScanUploadMasterDetailsCompletedEventArgs> getScanUploadMasterDetailsCompleted;
+        public event System.EventHandler<UdateScanUploadCompletedEventArgs> UdateScanUploadCompleted;
+        public event System.EventHandler<GetScanUploadImageCompletedEventArgs> GetScanUploadImageCompleted;
+        public event System.EventHandler<GetScanImageDetailsCompletedEventArgs> GetScanImageDetailsCompleted;
+        public event System.EventHandler<getSubBrokMasterDetailCompletedEventArgs> getSubBrokMasterDetailCompleted;
         
         /// <summary>
         /// Lock-free add: combines the new handler into a snapshot of the field and publishes it

@@ -47,60 +47,27 @@ namespace FenraTo.MasterProxy {
         /// lock-free helpers, each event owning its own backing field, so subscribers to one
         /// request type never affect another.
         /// </summary>
-        public event System.EventHandler<GetChqBookDetailsCompletedEventArgs> GetChqBookDetailsCompleted {
-            add { CombineCompletedHandler(ref acbl, value); }
-            remove { RemoveCompletedHandler(ref acbl, value); }
-        }
+        public event System.EventHandler<GetChqBookDetailsCompletedEventArgs> GetChqBookDetailsCompleted;
         
-        public event System.EventHandler<getWholeChequeBookCompletedEventArgs> getWholeChequeBookCompleted {
-            add { CombineCompletedHandler(ref acbm, value); }
-            remove { RemoveCompletedHandler(ref acbm, value); }
-        }
+        public event System.EventHandler<getWholeChequeBookCompletedEventArgs> getWholeChequeBookCompleted;
         
-        public event System.EventHandler<getBankListTableSearchCompletedEventArgs> getBankListTableSearchCompleted {
-            add { CombineCompletedHandler(ref acbn, value); }
-            remove { RemoveCompletedHandler(ref acbn, value); }
-        }
+        public event System.EventHandler<getBankListTableSearchCompletedEventArgs> getBankListTableSearchCompleted;
         
-        public event System.EventHandler<getChequeDosFileCompletedEventArgs> getChequeDosFileCompleted {
-            add { CombineCompletedHandler(ref acbo, value); }
-            remove { RemoveCompletedHandler(ref acbo, value); }
-        }
+        public event System.EventHandler<getChequeDosFileCompletedEventArgs> getChequeDosFileCompleted;
         
-        public event System.EventHandler<CheckSwBehaviourRoleCompletedEventArgs> CheckSwBehaviourRoleCompleted {
-            add { CombineCompletedHandler(ref acbp, value); }
-            remove { RemoveCompletedHandler(ref acbp, value); }
-        }
+        public event System.EventHandler<CheckSwBehaviourRoleCompletedEventArgs> CheckSwBehaviourRoleCompleted;
         
-        public event System.EventHandler<GetSotwareBehaviourCompletedEventArgs> GetSotwareBehaviourCompleted {
-            add { CombineCompletedHandler(ref acbq, value); }
-            remove { RemoveCompletedHandler(ref acbq, value); }
-        }
+        public event System.EventHandler<GetSotwareBehaviourCompletedEventArgs> GetSotwareBehaviourCompleted;
         
-        public event System.EventHandler<SetSoftwareBehaviourCompletedEventArgs> SetSoftwareBehaviourCompleted {
-            add { CombineCompletedHandler(ref acbr, value); }
-            remove { RemoveCompletedHandler(ref acbr, value); }
-        }
+        public event System.EventHandler<SetSoftwareBehaviourCompletedEventArgs> SetSoftwareBehaviourCompleted;
         
-        public event System.EventHandler<getExchangeSecurityCodeCompletedEventArgs> getExchangeSecurityCodeCompleted {
-            add { CombineCompletedHandler(ref acbs, value); }
-            remove { RemoveCompletedHandler(ref acbs, value); }
-        }
+        public event System.EventHandler<getExchangeSecurityCodeCompletedEventArgs> getExchangeSecurityCodeCompleted;
         
-        public event System.EventHandler<SetDerivativeMarketOprCompletedEventArgs> SetDerivativeMarketOprCompleted {
-            add { CombineCompletedHandler(ref acbt, value); }
-            remove { RemoveCompletedHandler(ref acbt, value); }
-        }
+        public event System.EventHandler<SetDerivativeMarketOprCompletedEventArgs> SetDerivativeMarketOprCompleted;
         
-        public event System.EventHandler<SearchDerivativeMarketCompletedEventArgs> SearchDerivativeMarketCompleted {
-            add { CombineCompletedHandler(ref acbu, value); }
-            remove { RemoveCompletedHandler(ref acbu, value); }
-        }
+        public event System.EventHandler<SearchDerivativeMarketCompletedEventArgs> SearchDerivativeMarketCompleted;
         
-        public event System.EventHandler<GetBrowseExchangeDetailsCompletedEventArgs> GetBrowseExchangeDetailsCompleted {
-            add { CombineCompletedHandler(ref acbv, value); }
-            remove { RemoveCompletedHandler(ref acbv, value); }
-        }
+        public event System.EventHandler<GetBrowseExchangeDetailsCompletedEventArgs> GetBrowseExchangeDetailsCompleted;
         
         public event System.EventHandler<getDerivativeDosFileCompletedEventArgs> getDerivativeDosFileCompleted {
             add { CombineCompletedHandler(ref acbw, value); }

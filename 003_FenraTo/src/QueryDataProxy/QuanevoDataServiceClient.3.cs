@@ -158,10 +158,7 @@ namespace FenraTo.QueryDataProxy {
         /// Handlers are stored in adct. Adding or removing a handler here only changes that
         /// delegate, and nothing in this class raises the event.
         /// </summary>
-        public event EventHandler< StockrecoCompletedEventArgs> StockrecoCompleted {
-            add { adct += value; }
-            remove { adct -= value; }
-        }
+        public event EventHandler< StockrecoCompletedEventArgs> StockrecoCompleted;
 
         public clsZipFile getNotionalProfitLoss(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, bool tlIncludebf, bool tlOptionsatprevclose, bool IsSMS) {
 

@@ -130,292 +130,64 @@ namespace FenraTo.ReportDataProxy {
         /// Completion event for the collateral register print call, backed by adpo. The lowercase
         /// name is the public event name, so subscribers must use that exact spelling.
         /// </summary>
-        public event System.EventHandler<getCollateralRegisterPrintCompletedEventArgs> getCollateralRegisterPrintCompleted {
-            add {
-                var eventHandler = adpo;
-                var updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpo, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpo;
-                    updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpo;
-                var updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpo, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpo;
-                    updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getCollateralRegisterPrintCompletedEventArgs> getCollateralRegisterPrintCompleted;
         
         /// <summary>
         /// Completion event for the opening balance master call, backed by adpp.
         /// </summary>
-        public event System.EventHandler<GetDosOpbalMasterCompletedEventArgs> GetDosOpbalMasterCompleted {
-            add {
-                var eventHandler = adpp;
-                var updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpp, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpp;
-                    updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpp;
-                var updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpp, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpp;
-                    updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<GetDosOpbalMasterCompletedEventArgs> GetDosOpbalMasterCompleted;
         
         /// <summary>
         /// Completion event for the cash and bank details call, backed by adpq.
         /// </summary>
-        public event System.EventHandler<getcashbankdetailsCompletedEventArgs> getcashbankdetailsCompleted {
-            add {
-                var eventHandler = adpq;
-                var updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpq, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpq;
-                    updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpq;
-                var updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpq, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpq;
-                    updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getcashbankdetailsCompletedEventArgs> getcashbankdetailsCompleted;
         
         /// <summary>
         /// Completion event for the narration master call, backed by adpr.
         /// </summary>
-        public event System.EventHandler<getDosNarrMastCompletedEventArgs> getDosNarrMastCompleted {
-            add {
-                var eventHandler = adpr;
-                var updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpr, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpr;
-                    updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpr;
-                var updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpr, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpr;
-                    updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getDosNarrMastCompletedEventArgs> getDosNarrMastCompleted;
         
         /// <summary>
         /// Completion event for the brokerage call, backed by adps.
         /// </summary>
-        public event System.EventHandler<getBrokerageCompletedEventArgs> getBrokerageCompleted {
-            add {
-                var eventHandler = adps;
-                var updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adps, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adps;
-                    updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adps;
-                var updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adps, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adps;
-                    updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getBrokerageCompletedEventArgs> getBrokerageCompleted;
         
         /// <summary>
         /// Completion event for the exposure figures call, backed by adpt.
         /// </summary>
-        public event System.EventHandler<getNbfcExpoCompletedEventArgs> getNbfcExpoCompleted {
-            add {
-                var eventHandler = adpt;
-                var updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpt, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpt;
-                    updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpt;
-                var updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpt, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpt;
-                    updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getNbfcExpoCompletedEventArgs> getNbfcExpoCompleted;
         
         /// <summary>
         /// Completion event for the cash-segment report, backed by adpu. It is separate from the
         /// cash-segment details event below, so a handler on one never fires for the other.
         /// </summary>
-        public event System.EventHandler<GetCashSegmentReportCompletedEventArgs> GetCashSegmentReportCompleted {
-            add {
-                var eventHandler = adpu;
-                var updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpu, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpu;
-                    updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpu;
-                var updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpu, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpu;
-                    updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<GetCashSegmentReportCompletedEventArgs> GetCashSegmentReportCompleted;
         
         /// <summary>
         /// Completion event for the cash-segment details call, backed by adpv.
         /// </summary>
-        public event System.EventHandler<getCashSegmentDetailsCompletedEventArgs> getCashSegmentDetailsCompleted {
-            add {
-                var eventHandler = adpv;
-                var updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpv, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpv;
-                    updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpv;
-                var updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpv, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpv;
-                    updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getCashSegmentDetailsCompletedEventArgs> getCashSegmentDetailsCompleted;
         
         /// <summary>
         /// Completion event for the net position export, backed by adpw.
         /// </summary>
-        public event System.EventHandler<ExportNetPositionRptCompletedEventArgs> ExportNetPositionRptCompleted {
-            add {
-                var eventHandler = adpw;
-                var updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpw, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpw;
-                    updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpw;
-                var updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpw, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpw;
-                    updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<ExportNetPositionRptCompletedEventArgs> ExportNetPositionRptCompleted;
         
         /// <summary>
         /// Completion event for the cost-base PDF call, backed by adpx.
         /// </summary>
-        public event System.EventHandler<CostBaseEtrPdfCompletedEventArgs> CostBaseEtrPdfCompleted {
-            add {
-                var eventHandler = adpx;
-                var updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpx, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpx;
-                    updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpx;
-                var updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpx, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpx;
-                    updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<CostBaseEtrPdfCompletedEventArgs> CostBaseEtrPdfCompleted;
         
         /// <summary>
         /// Completion event for the cash-segment cost-basis report, backed by adpy.
         /// </summary>
-        public event System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs> getCashSegmentCostBasisRptCompleted {
-            add {
-                var eventHandler = adpy;
-                var updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpy, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpy;
-                    updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpy;
-                var updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpy, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpy;
-                    updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs> getCashSegmentCostBasisRptCompleted;
         
         /// <summary>
         /// Completion event for the client bill report, backed by adpz. The client bill events that
         /// follow each have their own field, so a screen has to subscribe to each call it starts.
         /// </summary>
-        public event System.EventHandler<getClientBillRptCompletedEventArgs> getClientBillRptCompleted {
-            add {
-                var eventHandler = adpz;
-                var updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpz, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpz;
-                    updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpz;
-                var updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpz, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpz;
-                    updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getClientBillRptCompletedEventArgs> getClientBillRptCompleted;
         public event System.EventHandler<ExportClientBillRptCompletedEventArgs> ExportClientBillRptCompleted;
 
         public event System.EventHandler<GetClientBillDatFilesCompletedEventArgs> GetClientBillDatFilesCompleted;

@@ -12,293 +12,55 @@ namespace FenraTo.ReportDataProxy {
         /// own backing field. A change to one accessor pair should be made to every pair in the
         /// same way.
         /// </summary>
-        public event System.EventHandler<DosNbfcctrlCompletedEventArgs> DosNbfcctrlCompleted {
-            add {
-                // Take one read of the backing field as the starting snapshot. Every later step
-                // works on this local copy, never on the field itself, so a change made by another
-                // thread cannot affect a combine already in progress.
-                System.EventHandler<DosNbfcctrlCompletedEventArgs> handler = this.adts;
-                System.EventHandler<DosNbfcctrlCompletedEventArgs> handler2;
-                do {
-                    // handler2 holds the value this pass expects to find in the field. The loop
-                    // condition compares against it to tell whether the swap happened.
-                    handler2 = handler;
-                    // Delegate.Combine builds a new invocation list and leaves handler2 unchanged,
-                    // which is why a failed swap can simply retry from the fresh value. Combining
-                    // with a null snapshot returns value itself. Adding the same handler twice
-                    // puts it in the list twice, so it runs twice per completion.
-                    System.EventHandler<DosNbfcctrlCompletedEventArgs> handler3 = ((System.EventHandler<DosNbfcctrlCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
-                    // Publish the new list only if the field still holds the snapshot taken in
-                    // this pass. CompareExchange returns whatever the field held just before the
-                    // attempt. When that equals handler2, the swap took effect and the loop ends.
-                    // When another thread added or removed a handler in the meantime, the returned
-                    // value differs, becomes the new snapshot, and the combine is redone on top of
-                    // it, so no concurrent subscription is lost.
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adts, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-            // Unsubscribe with the same retry loop as add. Passing null as value leaves the list
-            // as it was.
-            remove {
-                // Snapshot the field once. Remove works on the copy so the result reflects a
-                // single consistent list.
-                System.EventHandler<DosNbfcctrlCompletedEventArgs> handler = this.adts;
-                System.EventHandler<DosNbfcctrlCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    // Delegate.Remove drops only the last occurrence of value from the list. A
-                    // handler added twice therefore has to be removed twice before it stops
-                    // running. Removing a handler that is not in the list returns the list
-                    // unchanged, so the swap still succeeds and the loop ends after one pass.
-                    // Removing the only handler leaves null in the field.
-                    System.EventHandler<DosNbfcctrlCompletedEventArgs> handler3 = ((System.EventHandler<DosNbfcctrlCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
-                    // Same compare-and-swap rule as in add. The removal is retried against the
-                    // latest list until no other thread has changed the field between the read and
-                    // the swap. This keeps a concurrent add from being overwritten by a stale list
-                    // without the new handler.
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adts, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-        }
+        public event System.EventHandler<DosNbfcctrlCompletedEventArgs> DosNbfcctrlCompleted;
         
         /// <summary>
         /// Same lock-free add and remove pattern, over the field adtt. It notifies when a
         /// stocks-to-unpledge request finishes.
         /// </summary>
-        public event System.EventHandler<StockstoUnpledgeCompletedEventArgs> StockstoUnpledgeCompleted {
-            add {
-                System.EventHandler<StockstoUnpledgeCompletedEventArgs> handler = this.adtt;
-                System.EventHandler<StockstoUnpledgeCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<StockstoUnpledgeCompletedEventArgs> handler3 = ((System.EventHandler<StockstoUnpledgeCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtt, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-            remove {
-                System.EventHandler<StockstoUnpledgeCompletedEventArgs> handler = this.adtt;
-                System.EventHandler<StockstoUnpledgeCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<StockstoUnpledgeCompletedEventArgs> handler3 = ((System.EventHandler<StockstoUnpledgeCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtt, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-        }
+        public event System.EventHandler<StockstoUnpledgeCompletedEventArgs> StockstoUnpledgeCompleted;
         
         /// <summary>
         /// Same pattern over adtu, for the securities firm request.
         /// </summary>
-        public event System.EventHandler<SecuritiesFirmDosCompletedEventArgs> SecuritiesFirmDosCompleted {
-            add {
-                System.EventHandler<SecuritiesFirmDosCompletedEventArgs> handler = this.adtu;
-                System.EventHandler<SecuritiesFirmDosCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<SecuritiesFirmDosCompletedEventArgs> handler3 = ((System.EventHandler<SecuritiesFirmDosCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtu, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-            remove {
-                System.EventHandler<SecuritiesFirmDosCompletedEventArgs> handler = this.adtu;
-                System.EventHandler<SecuritiesFirmDosCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<SecuritiesFirmDosCompletedEventArgs> handler3 = ((System.EventHandler<SecuritiesFirmDosCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtu, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-        }
+        public event System.EventHandler<SecuritiesFirmDosCompletedEventArgs> SecuritiesFirmDosCompleted;
         
         /// <summary>
         /// Same pattern over adtv, for the actual profit and loss request.
         /// </summary>
-        public event System.EventHandler<getWinActualprofitlossCompletedEventArgs> getWinActualprofitlossCompleted {
-            add {
-                System.EventHandler<getWinActualprofitlossCompletedEventArgs> handler = this.adtv;
-                System.EventHandler<getWinActualprofitlossCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<getWinActualprofitlossCompletedEventArgs> handler3 = ((System.EventHandler<getWinActualprofitlossCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtv, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-            remove {
-                System.EventHandler<getWinActualprofitlossCompletedEventArgs> handler = this.adtv;
-                System.EventHandler<getWinActualprofitlossCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<getWinActualprofitlossCompletedEventArgs> handler3 = ((System.EventHandler<getWinActualprofitlossCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtv, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-        }
+        public event System.EventHandler<getWinActualprofitlossCompletedEventArgs> getWinActualprofitlossCompleted;
         
         /// <summary>
         /// Same pattern over adtw, for the delivery position report.
         /// </summary>
-        public event System.EventHandler<DeliveryPositionCompletedEventArgs> DeliveryPositionCompleted {
-            add {
-                System.EventHandler<DeliveryPositionCompletedEventArgs> handler = this.adtw;
-                System.EventHandler<DeliveryPositionCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<DeliveryPositionCompletedEventArgs> handler3 = ((System.EventHandler<DeliveryPositionCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtw, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-            remove {
-                System.EventHandler<DeliveryPositionCompletedEventArgs> handler = this.adtw;
-                System.EventHandler<DeliveryPositionCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<DeliveryPositionCompletedEventArgs> handler3 = ((System.EventHandler<DeliveryPositionCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtw, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-        }
+        public event System.EventHandler<DeliveryPositionCompletedEventArgs> DeliveryPositionCompleted;
         
         /// <summary>
         /// Same pattern over adtx, for the delivery position file request. It is kept separate from
         /// DeliveryPositionCompleted, so a screen must subscribe to the one matching the call it
         /// made.
         /// </summary>
-        public event System.EventHandler<getDeliveryPositionDosFileCompletedEventArgs> getDeliveryPositionDosFileCompleted {
-            add {
-                System.EventHandler<getDeliveryPositionDosFileCompletedEventArgs> handler = this.adtx;
-                System.EventHandler<getDeliveryPositionDosFileCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<getDeliveryPositionDosFileCompletedEventArgs> handler3 = ((System.EventHandler<getDeliveryPositionDosFileCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtx, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-            remove {
-                System.EventHandler<getDeliveryPositionDosFileCompletedEventArgs> handler = this.adtx;
-                System.EventHandler<getDeliveryPositionDosFileCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<getDeliveryPositionDosFileCompletedEventArgs> handler3 = ((System.EventHandler<getDeliveryPositionDosFileCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtx, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-        }
+        public event System.EventHandler<getDeliveryPositionDosFileCompletedEventArgs> getDeliveryPositionDosFileCompleted;
         
         /// <summary>
         /// Same pattern over adty, for the delivery position export.
         /// </summary>
-        public event System.EventHandler<ExportDeliveryPositionCompletedEventArgs> ExportDeliveryPositionCompleted {
-            add {
-                System.EventHandler<ExportDeliveryPositionCompletedEventArgs> handler = this.adty;
-                System.EventHandler<ExportDeliveryPositionCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<ExportDeliveryPositionCompletedEventArgs> handler3 = ((System.EventHandler<ExportDeliveryPositionCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adty, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-            remove {
-                System.EventHandler<ExportDeliveryPositionCompletedEventArgs> handler = this.adty;
-                System.EventHandler<ExportDeliveryPositionCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<ExportDeliveryPositionCompletedEventArgs> handler3 = ((System.EventHandler<ExportDeliveryPositionCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adty, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-        }
+        public event System.EventHandler<ExportDeliveryPositionCompletedEventArgs> ExportDeliveryPositionCompleted;
         
         /// <summary>
         /// Same pattern over adtz, for the stock ageing report.
         /// </summary>
-        public event System.EventHandler<getStockAgeingCompletedEventArgs> getStockAgeingCompleted {
-            add {
-                System.EventHandler<getStockAgeingCompletedEventArgs> handler = this.adtz;
-                System.EventHandler<getStockAgeingCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<getStockAgeingCompletedEventArgs> handler3 = ((System.EventHandler<getStockAgeingCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtz, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-            remove {
-                System.EventHandler<getStockAgeingCompletedEventArgs> handler = this.adtz;
-                System.EventHandler<getStockAgeingCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<getStockAgeingCompletedEventArgs> handler3 = ((System.EventHandler<getStockAgeingCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adtz, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-        }
+        public event System.EventHandler<getStockAgeingCompletedEventArgs> getStockAgeingCompleted;
         
         /// <summary>
         /// Same pattern over adua, for the pledge instruction request.
         /// </summary>
-        public event System.EventHandler<PledgeInstructionCompletedEventArgs> PledgeInstructionCompleted {
-            add {
-                System.EventHandler<PledgeInstructionCompletedEventArgs> handler = this.adua;
-                System.EventHandler<PledgeInstructionCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<PledgeInstructionCompletedEventArgs> handler3 = ((System.EventHandler<PledgeInstructionCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adua, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-            remove {
-                System.EventHandler<PledgeInstructionCompletedEventArgs> handler = this.adua;
-                System.EventHandler<PledgeInstructionCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<PledgeInstructionCompletedEventArgs> handler3 = ((System.EventHandler<PledgeInstructionCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adua, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-        }
+        public event System.EventHandler<PledgeInstructionCompletedEventArgs> PledgeInstructionCompleted;
         
         /// <summary>
         /// Same pattern over adub, for the pledgee instruction file request.
         /// </summary>
-        public event System.EventHandler<getPledgeeInstructionDosFileCompletedEventArgs> getPledgeeInstructionDosFileCompleted {
-            add {
-                System.EventHandler<getPledgeeInstructionDosFileCompletedEventArgs> handler = this.adub;
-                System.EventHandler<getPledgeeInstructionDosFileCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<getPledgeeInstructionDosFileCompletedEventArgs> handler3 = ((System.EventHandler<getPledgeeInstructionDosFileCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adub, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-            remove {
-                System.EventHandler<getPledgeeInstructionDosFileCompletedEventArgs> handler = this.adub;
-                System.EventHandler<getPledgeeInstructionDosFileCompletedEventArgs> handler2;
-                do {
-                    handler2 = handler;
-                    System.EventHandler<getPledgeeInstructionDosFileCompletedEventArgs> handler3 = ((System.EventHandler<getPledgeeInstructionDosFileCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adub, handler3, handler2);
-                }
-                    while ((handler != handler2));
-            }
-        }
+        public event System.EventHandler<getPledgeeInstructionDosFileCompletedEventArgs> getPledgeeInstructionDosFileCompleted;
         
         /// <summary>
         /// Same pattern over aduc, for the unpledge instruction request.

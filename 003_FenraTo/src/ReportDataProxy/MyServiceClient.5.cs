@@ -266,206 +266,37 @@ namespace FenraTo.ReportDataProxy {
         /// holds the list that was read. Delegates are immutable, so Combine never changes the list
         /// other threads may be invoking; it returns a new one.
         /// </summary>
-        public event System.EventHandler<BillSummary1CompletedEventArgs> BillSummary1Completed {
-            add {
-                System.EventHandler<BillSummary1CompletedEventArgs> inotifyCompletedHandler = this.adkx;
-                System.EventHandler<BillSummary1CompletedEventArgs> eventHandlerTmp;
-                do {
-                    // Each pass starts from the value CompareExchange last returned. That value is
-                    // the field's actual content, so a retry merges with whatever another thread
-                    // stored in the meantime instead of overwriting it.
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    // Combine with a null current list yields just the new handler. Combine with a
-                    // null value leaves the list as it was, so adding null stores an equal list
-                    // and the loop ends after one pass.
-                    System.EventHandler<BillSummary1CompletedEventArgs> eventHandler = ((System.EventHandler<BillSummary1CompletedEventArgs>)(System.Delegate.Combine(eventHandlerTmp, value)));
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<BillSummary1CompletedEventArgs>>(ref this.adkx, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-            // Unsubscribing uses the same compare-and-swap retry as add, so concurrent add and
-            // remove calls on this event cannot lose each other's changes.
-            remove {
-                System.EventHandler<BillSummary1CompletedEventArgs> inotifyCompletedHandler = this.adkx;
-                System.EventHandler<BillSummary1CompletedEventArgs> eventHandlerTmp;
-                do {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    // Remove drops the last matching occurrence of the handler. If the handler was
-                    // never added, it returns the list unchanged and the swap still succeeds.
-                    // Removing the only handler leaves the field null, so whatever raises the
-                    // event must check for null first.
-                    System.EventHandler<BillSummary1CompletedEventArgs> eventHandler = ((System.EventHandler<BillSummary1CompletedEventArgs>)(System.Delegate.Remove(eventHandlerTmp, value)));
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<BillSummary1CompletedEventArgs>>(ref this.adkx, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-        }
+        public event System.EventHandler<BillSummary1CompletedEventArgs> BillSummary1Completed;
         
         /// <summary>
         /// This uses the same lock-free add and remove pattern as BillSummary1Completed. The
         /// argument type is the plain AsyncCompletedEventArgs, so subscribers get the error,
         /// cancellation and user state but no result value.
         /// </summary>
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> SaveReportTemplateCompleted {
-            add {
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> inotifyCompletedHandler = this.adky;
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> eventHandlerTmp;
-                do {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> eventHandler = ((System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs>)(System.Delegate.Combine(eventHandlerTmp, value)));
-                    // If another thread swapped the field between the read and this call, the
-                    // returned reference is not eventHandlerTmp, and the loop combines again from
-                    // that newer list.
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs>>(ref this.adky, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-            remove {
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> inotifyCompletedHandler = this.adky;
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> eventHandlerTmp;
-                do {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> eventHandler = ((System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs>)(System.Delegate.Remove(eventHandlerTmp, value)));
-                    // A lost race is retried the same way as in add. The handler removed is the
-                    // one present in the list at the moment the swap succeeds.
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs>>(ref this.adky, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-        }
+        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> SaveReportTemplateCompleted;
         
         /// <summary>
         /// This event is separate from BillSummary1Completed and has its own event-args type and
         /// backing field. Subscribing to one does not deliver completions of the other.
         /// </summary>
-        public event System.EventHandler<BillSummaryCompletedEventArgs> BillSummaryCompleted {
-            add {
-                System.EventHandler<BillSummaryCompletedEventArgs> inotifyCompletedHandler = this.adkz;
-                System.EventHandler<BillSummaryCompletedEventArgs> eventHandlerTmp;
-                do {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    System.EventHandler<BillSummaryCompletedEventArgs> eventHandler = ((System.EventHandler<BillSummaryCompletedEventArgs>)(System.Delegate.Combine(eventHandlerTmp, value)));
-                    // The combined delegate is stored only if the field still equals
-                    // eventHandlerTmp. Otherwise the loop repeats against the current list.
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<BillSummaryCompletedEventArgs>>(ref this.adkz, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-            remove {
-                System.EventHandler<BillSummaryCompletedEventArgs> inotifyCompletedHandler = this.adkz;
-                System.EventHandler<BillSummaryCompletedEventArgs> eventHandlerTmp;
-                do {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    System.EventHandler<BillSummaryCompletedEventArgs> eventHandler = ((System.EventHandler<BillSummaryCompletedEventArgs>)(System.Delegate.Remove(eventHandlerTmp, value)));
-                    // Removal retries under contention exactly as addition does. Removing a
-                    // handler that is not present is a no-op and does not throw.
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<BillSummaryCompletedEventArgs>>(ref this.adkz, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-        }
+        public event System.EventHandler<BillSummaryCompletedEventArgs> BillSummaryCompleted;
         
         /// <summary>
         /// This uses the same compare-and-swap add and remove pattern as the other completion
         /// events. Handlers receive GetConfirmReportNameCompletedEventArgs.
         /// </summary>
-        public event System.EventHandler<GetConfirmReportNameCompletedEventArgs> GetConfirmReportNameCompleted {
-            add {
-                System.EventHandler<GetConfirmReportNameCompletedEventArgs> inotifyCompletedHandler = this.adla;
-                System.EventHandler<GetConfirmReportNameCompletedEventArgs> eventHandlerTmp;
-                do {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    System.EventHandler<GetConfirmReportNameCompletedEventArgs> eventHandler = ((System.EventHandler<GetConfirmReportNameCompletedEventArgs>)(System.Delegate.Combine(eventHandlerTmp, value)));
-                    // Publication is conditional on no concurrent change since the read. The while
-                    // test below decides whether to retry.
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<GetConfirmReportNameCompletedEventArgs>>(ref this.adla, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-            remove {
-                System.EventHandler<GetConfirmReportNameCompletedEventArgs> inotifyCompletedHandler = this.adla;
-                System.EventHandler<GetConfirmReportNameCompletedEventArgs> eventHandlerTmp;
-                do {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    System.EventHandler<GetConfirmReportNameCompletedEventArgs> eventHandler = ((System.EventHandler<GetConfirmReportNameCompletedEventArgs>)(System.Delegate.Remove(eventHandlerTmp, value)));
-                    // The handler list is replaced, not mutated, so a raise already in progress on
-                    // another thread still calls the list it captured, including a handler removed
-                    // here.
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<GetConfirmReportNameCompletedEventArgs>>(ref this.adla, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-        }
+        public event System.EventHandler<GetConfirmReportNameCompletedEventArgs> GetConfirmReportNameCompleted;
 
         /// <summary>
         /// Handlers for the notional report-name completion are stored with the same lock-free
         /// pattern as the events above.
         /// </summary>
-        public event System.EventHandler<GetNotionalReportNameCompletedEventArgs> GetNotionalReportNameCompleted
-        {
-            add
-            {
-                System.EventHandler<GetNotionalReportNameCompletedEventArgs> inotifyCompletedHandler = this.adlb;
-                System.EventHandler<GetNotionalReportNameCompletedEventArgs> eventHandlerTmp;
-                do
-                {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    System.EventHandler<GetNotionalReportNameCompletedEventArgs> eventHandler = ((System.EventHandler<GetNotionalReportNameCompletedEventArgs>)(System.Delegate.Combine(eventHandlerTmp, value)));
-                    // If the swap fails because another subscriber got in first, the loop rebuilds
-                    // the combined list from the value just returned.
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<GetNotionalReportNameCompletedEventArgs>>(ref this.adlb, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-            remove
-            {
-                System.EventHandler<GetNotionalReportNameCompletedEventArgs> inotifyCompletedHandler = this.adlb;
-                System.EventHandler<GetNotionalReportNameCompletedEventArgs> eventHandlerTmp;
-                do
-                {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    System.EventHandler<GetNotionalReportNameCompletedEventArgs> eventHandler = ((System.EventHandler<GetNotionalReportNameCompletedEventArgs>)(System.Delegate.Remove(eventHandlerTmp, value)));
-                    // This is the same retrying removal as the other events. A null or absent
-                    // handler leaves the list unchanged.
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<GetNotionalReportNameCompletedEventArgs>>(ref this.adlb, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-        }
+        public event System.EventHandler<GetNotionalReportNameCompletedEventArgs> GetNotionalReportNameCompleted;
 
         /// <summary>
         /// Handlers for the notional email-send completion are kept with the same compare-and-swap
         /// add and remove pattern.
         /// </summary>
-        public event System.EventHandler<GetNotionalEmailSendCompletedEventArgs> GetNotionalEmailSendCompleted
-        {
-            add
-            {
-                System.EventHandler<GetNotionalEmailSendCompletedEventArgs> inotifyCompletedHandler = this.adlc;
-                System.EventHandler<GetNotionalEmailSendCompletedEventArgs> eventHandlerTmp;
-                do
-                {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    System.EventHandler<GetNotionalEmailSendCompletedEventArgs> eventHandler = ((System.EventHandler<GetNotionalEmailSendCompletedEventArgs>)(System.Delegate.Combine(eventHandlerTmp, value)));
-                    // The loop continues until no other thread has changed the field between the
-                    // read and the swap.
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<GetNotionalEmailSendCompletedEventArgs>>(ref this.adlc, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-            remove
-            {
-                System.EventHandler<GetNotionalEmailSendCompletedEventArgs> inotifyCompletedHandler = this.adlc;
-                System.EventHandler<GetNotionalEmailSendCompletedEventArgs> eventHandlerTmp;
-                do
-                {
-                    eventHandlerTmp = inotifyCompletedHandler;
-                    System.EventHandler<GetNotionalEmailSendCompletedEventArgs> eventHandler = ((System.EventHandler<GetNotionalEmailSendCompletedEventArgs>)(System.Delegate.Remove(eventHandlerTmp, value)));
-                    // When the last handler is removed, the field becomes null again.
-                    inotifyCompletedHandler = System.Threading.Interlocked.CompareExchange<System.EventHandler<GetNotionalEmailSendCompletedEventArgs>>(ref this.adlc, eventHandler, eventHandlerTmp);
-                }
-                while ((inotifyCompletedHandler != eventHandlerTmp));
-            }
-        }
+        public event System.EventHandler<GetNotionalEmailSendCompletedEventArgs> GetNotionalEmailSendCompleted;
     }
 }

@@ -12,324 +12,47 @@ namespace FenraTo.ReportDataProxy {
         /// <summary>
         /// Occurs when the asynchronous operation getActualDematDataDosFile completes.
         /// </summary>
-        public event System.EventHandler<getActualDematDataDosFileCompletedEventArgs> getActualDematDataDosFileCompleted {
-            // Subscribing never takes a lock. The new handler list is built off to the side and
-            // published with one atomic compare-and-swap, so concurrent subscribers on other
-            // threads cannot lose each other's handlers.
-            add {
-                // Snapshot of the current invocation list. It may be null when nobody has
-                // subscribed yet, and Delegate.Combine treats null as an empty list.
-                System.EventHandler<getActualDematDataDosFileCompletedEventArgs> subscriptionHandler = this.adlz;
-                System.EventHandler<getActualDematDataDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    // Remember exactly which list the combined delegate was built from. The swap
-                    // below only succeeds if the field still holds this same instance.
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // Delegate.Combine returns a new immutable delegate and leaves the snapshot
-                    // untouched. Readers that already copied the field keep a consistent list. If
-                    // value is null, the result is the snapshot itself and the swap stores the
-                    // same reference.
-                    System.EventHandler<getActualDematDataDosFileCompletedEventArgs> combinedSubscriptionHandler = ((System.EventHandler<getActualDematDataDosFileCompletedEventArgs>)(System.Delegate.Combine(subscriptionHandlerCopy, value)));
-                    // CompareExchange writes the combined list only if the field still equals the
-                    // snapshot. It returns whatever the field held at that moment, and the loop
-                    // condition uses that value to detect a lost race.
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.adlz, combinedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-            // Unsubscribing uses the same compare-and-swap loop as add. A plain read-modify-write
-            // here could silently undo a subscription made at the same moment on another thread.
-            remove {
-                // The field may be null when there are no subscribers. Removing from null yields
-                // null, so unsubscribing with nothing subscribed is a harmless no-op.
-                System.EventHandler<getActualDematDataDosFileCompletedEventArgs> subscriptionHandler = this.adlz;
-                System.EventHandler<getActualDematDataDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // Delegate.Remove drops only the last occurrence of value. A handler added
-                    // twice must be removed twice, and removing a handler that was never added
-                    // returns the snapshot unchanged.
-                    System.EventHandler<getActualDematDataDosFileCompletedEventArgs> removedSubscriptionHandler = ((System.EventHandler<getActualDematDataDosFileCompletedEventArgs>)(System.Delegate.Remove(subscriptionHandlerCopy, value)));
-                    // When another thread changed the field after the snapshot, this swap fails
-                    // and the loop retries with the returned value. Without the retry, that
-                    // thread's change would be overwritten.
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.adlz, removedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-        }
+        public event System.EventHandler<getActualDematDataDosFileCompletedEventArgs> getActualDematDataDosFileCompleted;
         
         /// <summary>
         /// Occurs when the asynchronous operation GetInterSettlementTransfer completes.
         /// </summary>
-        public event System.EventHandler<GetInterSettlementTransferCompletedEventArgs> GetInterSettlementTransferCompleted {
-            // Same lock-free subscription pattern as the other completion events. Each event has
-            // its own backing field, so adding here never contends with subscribers of other
-            // operations.
-            add {
-                // Start from the live list. The loop below tolerates this read being stale by the
-                // time the swap happens.
-                System.EventHandler<GetInterSettlementTransferCompletedEventArgs> subscriptionHandler = this.adma;
-                System.EventHandler<GetInterSettlementTransferCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // Handlers run in subscription order, because Combine appends value after the
-                    // existing entries. Adding the same handler twice makes it run twice per
-                    // completion.
-                    System.EventHandler<GetInterSettlementTransferCompletedEventArgs> combinedSubscriptionHandler = ((System.EventHandler<GetInterSettlementTransferCompletedEventArgs>)(System.Delegate.Combine(subscriptionHandlerCopy, value)));
-                    // The equality test after this call compares references, not contents. Two
-                    // lists holding the same handlers but built separately still count as
-                    // different, which forces a retry.
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.adma, combinedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-            // Removal mirrors add. Each pass rebuilds the list from the latest snapshot, so it
-            // converges even under heavy concurrent subscription churn.
-            remove {
-                System.EventHandler<GetInterSettlementTransferCompletedEventArgs> subscriptionHandler = this.adma;
-                System.EventHandler<GetInterSettlementTransferCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // Matching is by target and method. A lambda written again elsewhere is a
-                    // different delegate and will not remove the first one, so keep the original
-                    // instance to unsubscribe.
-                    System.EventHandler<GetInterSettlementTransferCompletedEventArgs> removedSubscriptionHandler = ((System.EventHandler<GetInterSettlementTransferCompletedEventArgs>)(System.Delegate.Remove(subscriptionHandlerCopy, value)));
-                    // When the last handler is removed, Remove returns null and the field returns
-                    // to its unsubscribed state.
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.adma, removedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-        }
+        public event System.EventHandler<GetInterSettlementTransferCompletedEventArgs> GetInterSettlementTransferCompleted;
         
         /// <summary>
         /// Occurs when the asynchronous operation getInterSettlementDosFile completes.
         /// </summary>
-        public event System.EventHandler<getInterSettlementDosFileCompletedEventArgs> getInterSettlementDosFileCompleted {
-            // Lock-free add. Ordering the combine before the swap is what makes the update atomic;
-            // assigning the field directly would race with other subscribers.
-            add {
-                System.EventHandler<getInterSettlementDosFileCompletedEventArgs> subscriptionHandler = this.admb;
-                System.EventHandler<getInterSettlementDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                // Each iteration is bounded work: one combine and one atomic swap. Retries only
-                // happen while other threads are modifying this same field.
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    System.EventHandler<getInterSettlementDosFileCompletedEventArgs> combinedSubscriptionHandler = ((System.EventHandler<getInterSettlementDosFileCompletedEventArgs>)(System.Delegate.Combine(subscriptionHandlerCopy, value)));
-                    // Success is recognised by the returned value equalling the snapshot. Any
-                    // other value means another writer won, and that value becomes the next
-                    // snapshot.
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admb, combinedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-            // Lock-free remove for this operation's completion event.
-            remove {
-                System.EventHandler<getInterSettlementDosFileCompletedEventArgs> subscriptionHandler = this.admb;
-                System.EventHandler<getInterSettlementDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // An absent handler leaves the list unchanged. The swap then stores the same
-                    // reference, and the loop exits after one pass.
-                    System.EventHandler<getInterSettlementDosFileCompletedEventArgs> removedSubscriptionHandler = ((System.EventHandler<getInterSettlementDosFileCompletedEventArgs>)(System.Delegate.Remove(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admb, removedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-        }
+        public event System.EventHandler<getInterSettlementDosFileCompletedEventArgs> getInterSettlementDosFileCompleted;
         
         /// <summary>
         /// Occurs when the asynchronous operation getAMLDosFile completes.
         /// </summary>
-        public event System.EventHandler<getAMLDosFileCompletedEventArgs> getAMLDosFileCompleted {
-            // Add uses compare-and-swap rather than a lock, so subscribing never blocks.
-            add {
-                System.EventHandler<getAMLDosFileCompletedEventArgs> subscriptionHandler = this.admc;
-                System.EventHandler<getAMLDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // Combine allocates a new delegate on every attempt. A failed attempt's
-                    // allocation is simply discarded, and nothing shared is mutated before the
-                    // swap.
-                    System.EventHandler<getAMLDosFileCompletedEventArgs> combinedSubscriptionHandler = ((System.EventHandler<getAMLDosFileCompletedEventArgs>)(System.Delegate.Combine(subscriptionHandlerCopy, value)));
-                    // Publish the new list only if no other thread replaced the field in between.
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admc, combinedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-            // Remove follows the same retry rules as add.
-            remove {
-                System.EventHandler<getAMLDosFileCompletedEventArgs> subscriptionHandler = this.admc;
-                System.EventHandler<getAMLDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // Only the last matching entry is dropped, so duplicate subscriptions shrink
-                    // by one per call.
-                    System.EventHandler<getAMLDosFileCompletedEventArgs> removedSubscriptionHandler = ((System.EventHandler<getAMLDosFileCompletedEventArgs>)(System.Delegate.Remove(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admc, removedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-        }
+        public event System.EventHandler<getAMLDosFileCompletedEventArgs> getAMLDosFileCompleted;
         
         /// <summary>
         /// Occurs when the asynchronous operation getChequeDosFile completes.
         /// </summary>
-        public event System.EventHandler<getChequeDosFileCompletedEventArgs> getChequeDosFileCompleted {
-            // Lock-free add. Concurrent adds from several threads all end up in the list, in the
-            // order their swaps succeeded.
-            add {
-                System.EventHandler<getChequeDosFileCompletedEventArgs> subscriptionHandler = this.admd;
-                System.EventHandler<getChequeDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // The snapshot is combined, not the field itself. Re-reading the field here
-                    // would break the check that detects a concurrent change.
-                    System.EventHandler<getChequeDosFileCompletedEventArgs> combinedSubscriptionHandler = ((System.EventHandler<getChequeDosFileCompletedEventArgs>)(System.Delegate.Combine(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admd, combinedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-            // Lock-free remove, safe to call even when the handler was never subscribed.
-            remove {
-                System.EventHandler<getChequeDosFileCompletedEventArgs> subscriptionHandler = this.admd;
-                System.EventHandler<getChequeDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // When value is null, Remove returns the snapshot unchanged and the call does
-                    // nothing.
-                    System.EventHandler<getChequeDosFileCompletedEventArgs> removedSubscriptionHandler = ((System.EventHandler<getChequeDosFileCompletedEventArgs>)(System.Delegate.Remove(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admd, removedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-        }
+        public event System.EventHandler<getChequeDosFileCompletedEventArgs> getChequeDosFileCompleted;
         
         /// <summary>
         /// Occurs when the asynchronous operation getCTCLDosFile completes.
         /// </summary>
-        public event System.EventHandler<getCTCLDosFileCompletedEventArgs> getCTCLDosFileCompleted {
-            // Subscriptions are published atomically. A handler is either fully in the list or not
-            // in it, and is never half-applied.
-            add {
-                System.EventHandler<getCTCLDosFileCompletedEventArgs> subscriptionHandler = this.adme;
-                System.EventHandler<getCTCLDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    System.EventHandler<getCTCLDosFileCompletedEventArgs> combinedSubscriptionHandler = ((System.EventHandler<getCTCLDosFileCompletedEventArgs>)(System.Delegate.Combine(subscriptionHandlerCopy, value)));
-                    // Loops until the swap lands on an unchanged field.
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.adme, combinedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-            // Unsubscribe with the same instance that was subscribed; anything else is a no-op.
-            remove {
-                System.EventHandler<getCTCLDosFileCompletedEventArgs> subscriptionHandler = this.adme;
-                System.EventHandler<getCTCLDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // The result may be null once the final handler goes, and that is the normal
-                    // empty state.
-                    System.EventHandler<getCTCLDosFileCompletedEventArgs> removedSubscriptionHandler = ((System.EventHandler<getCTCLDosFileCompletedEventArgs>)(System.Delegate.Remove(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.adme, removedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-        }
+        public event System.EventHandler<getCTCLDosFileCompletedEventArgs> getCTCLDosFileCompleted;
         
         /// <summary>
         /// Occurs when the asynchronous operation getMVMDosFile completes.
         /// </summary>
-        public event System.EventHandler<getMVMDosFileCompletedEventArgs> getMVMDosFileCompleted {
-            // Same compare-and-swap add as the other completion events.
-            add {
-                System.EventHandler<getMVMDosFileCompletedEventArgs> subscriptionHandler = this.admf;
-                System.EventHandler<getMVMDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // Appends value to the end of the snapshot, so it runs after the handlers
-                    // already present.
-                    System.EventHandler<getMVMDosFileCompletedEventArgs> combinedSubscriptionHandler = ((System.EventHandler<getMVMDosFileCompletedEventArgs>)(System.Delegate.Combine(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admf, combinedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-            // Same compare-and-swap remove. A losing race simply retries from the fresh value.
-            remove {
-                System.EventHandler<getMVMDosFileCompletedEventArgs> subscriptionHandler = this.admf;
-                System.EventHandler<getMVMDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    System.EventHandler<getMVMDosFileCompletedEventArgs> removedSubscriptionHandler = ((System.EventHandler<getMVMDosFileCompletedEventArgs>)(System.Delegate.Remove(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admf, removedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-        }
+        public event System.EventHandler<getMVMDosFileCompletedEventArgs> getMVMDosFileCompleted;
         
         /// <summary>
         /// Occurs when the asynchronous operation getHolidayDosFile completes.
         /// </summary>
-        public event System.EventHandler<getHolidayDosFileCompletedEventArgs> getHolidayDosFileCompleted {
-            // Lock-free add. No ordering is guaranteed between subscribers racing from different
-            // threads beyond the order their swaps succeed.
-            add {
-                System.EventHandler<getHolidayDosFileCompletedEventArgs> subscriptionHandler = this.admg;
-                System.EventHandler<getHolidayDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    System.EventHandler<getHolidayDosFileCompletedEventArgs> combinedSubscriptionHandler = ((System.EventHandler<getHolidayDosFileCompletedEventArgs>)(System.Delegate.Combine(subscriptionHandlerCopy, value)));
-                    // A returned value different from the snapshot means a concurrent edit
-                    // happened. The loop rebuilds from it instead of overwriting that edit.
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admg, combinedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-            // Lock-free remove. The list is never edited in place, so removing during an ongoing
-            // raise does not affect that raise.
-            remove {
-                System.EventHandler<getHolidayDosFileCompletedEventArgs> subscriptionHandler = this.admg;
-                System.EventHandler<getHolidayDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    System.EventHandler<getHolidayDosFileCompletedEventArgs> removedSubscriptionHandler = ((System.EventHandler<getHolidayDosFileCompletedEventArgs>)(System.Delegate.Remove(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admg, removedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-        }
+        public event System.EventHandler<getHolidayDosFileCompletedEventArgs> getHolidayDosFileCompleted;
         
         /// <summary>
         /// Occurs when the asynchronous operation getInvestorDosFile completes.
         /// </summary>
-        public event System.EventHandler<getInvestorDosFileCompletedEventArgs> getInvestorDosFileCompleted {
-            // Atomic subscribe, repeated until uncontended.
-            add {
-                System.EventHandler<getInvestorDosFileCompletedEventArgs> subscriptionHandler = this.admh;
-                System.EventHandler<getInvestorDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    // Combining with a null snapshot yields value alone, which covers the first
-                    // subscriber.
-                    System.EventHandler<getInvestorDosFileCompletedEventArgs> combinedSubscriptionHandler = ((System.EventHandler<getInvestorDosFileCompletedEventArgs>)(System.Delegate.Combine(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admh, combinedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-            // Atomic unsubscribe. Calling it twice after a single subscribe leaves the list
-            // unchanged the second time.
-            remove {
-                System.EventHandler<getInvestorDosFileCompletedEventArgs> subscriptionHandler = this.admh;
-                System.EventHandler<getInvestorDosFileCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    System.EventHandler<getInvestorDosFileCompletedEventArgs> removedSubscriptionHandler = ((System.EventHandler<getInvestorDosFileCompletedEventArgs>)(System.Delegate.Remove(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admh, removedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-        }
+        public event System.EventHandler<getInvestorDosFileCompletedEventArgs> getInvestorDosFileCompleted;
         
         /// <summary>
         /// Occurs when the asynchronous operation getNotesDosFile completes.
@@ -702,29 +425,6 @@ namespace FenraTo.ReportDataProxy {
         /// <summary>
         /// Occurs when the asynchronous operation derpossummary completes.
         /// </summary>
-        public event System.EventHandler<derpossummaryCompletedEventArgs> derpossummaryCompleted {
-            // Last completion event, with the same lock-free add as all the others.
-            add {
-                System.EventHandler<derpossummaryCompletedEventArgs> subscriptionHandler = this.admv;
-                System.EventHandler<derpossummaryCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    System.EventHandler<derpossummaryCompletedEventArgs> combinedSubscriptionHandler = ((System.EventHandler<derpossummaryCompletedEventArgs>)(System.Delegate.Combine(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admv, combinedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-            // Lock-free remove. Removing the only handler leaves the field null.
-            remove {
-                System.EventHandler<derpossummaryCompletedEventArgs> subscriptionHandler = this.admv;
-                System.EventHandler<derpossummaryCompletedEventArgs> subscriptionHandlerCopy;
-                do {
-                    subscriptionHandlerCopy = subscriptionHandler;
-                    System.EventHandler<derpossummaryCompletedEventArgs> removedSubscriptionHandler = ((System.EventHandler<derpossummaryCompletedEventArgs>)(System.Delegate.Remove(subscriptionHandlerCopy, value)));
-                    subscriptionHandler = System.Threading.Interlocked.CompareExchange(ref this.admv, removedSubscriptionHandler, subscriptionHandlerCopy);
-                }
-                    while ((subscriptionHandler != subscriptionHandlerCopy));
-            }
-        }
+        public event System.EventHandler<derpossummaryCompletedEventArgs> derpossummaryCompleted;
     }
 }

@@ -4,48 +4,10 @@ namespace FenraTo.ReportProgressDuplexProxy {
     public partial class ReportProgressServiceClient : System.ServiceModel.DuplexClientBase<IReportProgressService>, IReportProgressService {
 
         /// <remarks/>
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> getOdinMarginUploadExportCompleted {
-            add {
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> current = this.agiv;
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> previous;
-                do {
-                    previous = current;
-                    System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> combined = ((System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
-                    current = System.Threading.Interlocked.CompareExchange(ref this.agiv, combined, previous);
-                } while ((current != previous));
-            }
-            remove {
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> current = this.agiv;
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> previous;
-                do {
-                    previous = current;
-                    System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> reduced = ((System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
-                    current = System.Threading.Interlocked.CompareExchange(ref this.agiv, reduced, previous);
-                } while ((current != previous));
-            }
-        }
+        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> getOdinMarginUploadExportCompleted;
 
         /// <remarks/>
-        public event System.EventHandler<getVelvoroLettersCompletedEventArgs> getVelvoroLettersCompleted {
-            add {
-                System.EventHandler<getVelvoroLettersCompletedEventArgs> current = this.agiw;
-                System.EventHandler<getVelvoroLettersCompletedEventArgs> previous;
-                do {
-                    previous = current;
-                    System.EventHandler<getVelvoroLettersCompletedEventArgs> combined = ((System.EventHandler<getVelvoroLettersCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
-                    current = System.Threading.Interlocked.CompareExchange(ref this.agiw, combined, previous);
-                } while ((current != previous));
-            }
-            remove {
-                System.EventHandler<getVelvoroLettersCompletedEventArgs> current = this.agiw;
-                System.EventHandler<getVelvoroLettersCompletedEventArgs> previous;
-                do {
-                    previous = current;
-                    System.EventHandler<getVelvoroLettersCompletedEventArgs> reduced = ((System.EventHandler<getVelvoroLettersCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
-                    current = System.Threading.Interlocked.CompareExchange(ref this.agiw, reduced, previous);
-                } while ((current != previous));
-            }
-        }
+        public event System.EventHandler<getVelvoroLettersCompletedEventArgs> getVelvoroLettersCompleted;
 
         /// <remarks/>
         public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> DuplexMethodCompleted {

@@ -10,38 +10,23 @@ namespace FenraTo.ServiceReference1 {
         /// the field exists, and removing a handler that was never added leaves the field
         /// unchanged.
         /// </summary>
-        public event System.EventHandler<getSettlementmasterCompletedEventArgs> getSettlementmasterCompleted {
-            add { adyj += value; }
-            remove { adyj -= value; }
-        }
+        public event System.EventHandler<getSettlementmasterCompletedEventArgs> getSettlementmasterCompleted;
         /// <summary>
         /// Forwards to the same kind of backing field as getSettlementmasterCompleted. Adding the
         /// same handler twice makes it run twice when the event is raised.
         /// </summary>
-        public event System.EventHandler<getsetupparametersCompletedEventArgs> getsetupparametersCompleted {
-            add { adyk += value; }
-            remove { adyk -= value; }
-        }
+        public event System.EventHandler<getsetupparametersCompletedEventArgs> getsetupparametersCompleted;
         /// <summary>
         /// Kept separate from LD_SetJobCompleted, so subscribing to one gives no notice for the
         /// other.
         /// </summary>
-        public event System.EventHandler<LD_SetJob_CollCompletedEventArgs> LD_SetJob_CollCompleted {
-            add { adyl += value; }
-            remove { adyl -= value; }
-        }
-        public event System.EventHandler<LD_SetJobCompletedEventArgs> LD_SetJobCompleted {
-            add { adym += value; }
-            remove { adym -= value; }
-        }
+        public event System.EventHandler<LD_SetJob_CollCompletedEventArgs> LD_SetJob_CollCompleted;
+        public event System.EventHandler<LD_SetJobCompletedEventArgs> LD_SetJobCompleted;
         /// <summary>
         /// The server date arrives only through this event. A handler added after the call has
         /// finished misses that result.
         /// </summary>
-        public event System.EventHandler<GetDateCompletedEventArgs> GetDateCompleted {
-            add { adyn += value; }
-            remove { adyn -= value; }
-        }
+        public event System.EventHandler<GetDateCompletedEventArgs> GetDateCompleted;
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void getFirmRightsAsync(string p_Error, object userState = null) {

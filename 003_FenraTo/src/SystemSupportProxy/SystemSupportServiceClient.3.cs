@@ -12,334 +12,48 @@ namespace FenraTo.SystemSupportProxy {
         /// start. Without the retry loop, two threads subscribing at once could each build on the
         /// same old list, and one handler would be silently lost.
         /// </summary>
-        public event System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs> getFirmLvlSecDetailsCompleted {
-            add {
-                // Only a snapshot is read here. Every later decision compares against this
-                // snapshot, never against a fresh read of the field.
-                System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs> inValue = this.adyr;
-                System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs> comparand;
-                do {
-                    comparand = inValue;
-                    // Combine with a null comparand returns just value. Combine with a null value
-                    // returns the comparand unchanged, so subscribing null leaves the list as it
-                    // was.
-                    System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs> eventHandler = (System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-                    // CompareExchange returns whatever the field held. If that is not the
-                    // snapshot, another thread changed the list in between, and the loop retries
-                    // with the newer list as its base.
-                    inValue = System.Threading.Interlocked.CompareExchange(ref this.adyr, eventHandler, comparand);
-                }
-                while (((object)inValue != (object)comparand));
-            }
-            // Removal uses the same compare-and-retry pattern, so concurrent subscribe and
-            // unsubscribe calls cannot overwrite each other.
-            remove {
-                System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs> inValue = this.adyr;
-                System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs> comparand;
-                do {
-                    comparand = inValue;
-                    // Remove drops the last matching occurrence of value. If value was never
-                    // subscribed, the list comes back unchanged. Removing the only handler yields
-                    // null, so raising code must check for null.
-                    System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs> eventHandler = (System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-                    inValue = System.Threading.Interlocked.CompareExchange(ref this.adyr, eventHandler, comparand);
-                }
-                while (((object)inValue != (object)comparand));
-            }
-        }
+        public event System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs> getFirmLvlSecDetailsCompleted;
         
 
 		/// <summary>
 		/// Same lock-free accessor pattern as getFirmLvlSecDetailsCompleted, over its own backing
 		/// field. Every completion event below follows the same rules.
 		/// </summary>
-		public event System.EventHandler<getFirmrightsCompletedEventArgs> getFirmrightsCompleted {
-			add {
-				System.EventHandler<getFirmrightsCompletedEventArgs> inValue = this.adys;
-				System.EventHandler<getFirmrightsCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<getFirmrightsCompletedEventArgs> eventHandler = (System.EventHandler<getFirmrightsCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adys, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<getFirmrightsCompletedEventArgs> inValue = this.adys;
-				System.EventHandler<getFirmrightsCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<getFirmrightsCompletedEventArgs> eventHandler = (System.EventHandler<getFirmrightsCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adys, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<getFirmrightsCompletedEventArgs> getFirmrightsCompleted;
 		
 		/// <summary>
 		/// Each event owns a separate backing field. Copying an accessor pair without changing both
 		/// field references would mix handlers of different argument types onto one field.
 		/// </summary>
-		public event System.EventHandler<FirmLvlSecuritySaveCompletedEventArgs> FirmLvlSecuritySaveCompleted {
-			add {
-				System.EventHandler<FirmLvlSecuritySaveCompletedEventArgs> inValue = this.adyt;
-				System.EventHandler<FirmLvlSecuritySaveCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<FirmLvlSecuritySaveCompletedEventArgs> eventHandler = (System.EventHandler<FirmLvlSecuritySaveCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyt, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<FirmLvlSecuritySaveCompletedEventArgs> inValue = this.adyt;
-				System.EventHandler<FirmLvlSecuritySaveCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<FirmLvlSecuritySaveCompletedEventArgs> eventHandler = (System.EventHandler<FirmLvlSecuritySaveCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyt, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<FirmLvlSecuritySaveCompletedEventArgs> FirmLvlSecuritySaveCompleted;
 		
 		/// <summary>
 		/// Same compare-and-retry add and remove as above. Subscribing the same handler twice adds
 		/// it twice, and each remove takes out one copy.
 		/// </summary>
-		public event System.EventHandler<GetDBAUsersCompletedEventArgs> GetDBAUsersCompleted {
-			add {
-				System.EventHandler<GetDBAUsersCompletedEventArgs> inValue = this.adyu;
-				System.EventHandler<GetDBAUsersCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetDBAUsersCompletedEventArgs> eventHandler = (System.EventHandler<GetDBAUsersCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyu, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<GetDBAUsersCompletedEventArgs> inValue = this.adyu;
-				System.EventHandler<GetDBAUsersCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetDBAUsersCompletedEventArgs> eventHandler = (System.EventHandler<GetDBAUsersCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyu, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<GetDBAUsersCompletedEventArgs> GetDBAUsersCompleted;
 		
-		public event System.EventHandler<GetDBAUserDetailsCompletedEventArgs> GetDBAUserDetailsCompleted {
-			add {
-				System.EventHandler<GetDBAUserDetailsCompletedEventArgs> inValue = this.adyv;
-				System.EventHandler<GetDBAUserDetailsCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetDBAUserDetailsCompletedEventArgs> eventHandler = (System.EventHandler<GetDBAUserDetailsCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyv, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<GetDBAUserDetailsCompletedEventArgs> inValue = this.adyv;
-				System.EventHandler<GetDBAUserDetailsCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetDBAUserDetailsCompletedEventArgs> eventHandler = (System.EventHandler<GetDBAUserDetailsCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyv, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<GetDBAUserDetailsCompletedEventArgs> GetDBAUserDetailsCompleted;
 		
-		public event System.EventHandler<GetIeuserCompletedEventArgs> GetIeuserCompleted {
-			add {
-				System.EventHandler<GetIeuserCompletedEventArgs> inValue = this.adyw;
-				System.EventHandler<GetIeuserCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetIeuserCompletedEventArgs> eventHandler = (System.EventHandler<GetIeuserCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyw, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<GetIeuserCompletedEventArgs> inValue = this.adyw;
-				System.EventHandler<GetIeuserCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetIeuserCompletedEventArgs> eventHandler = (System.EventHandler<GetIeuserCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyw, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<GetIeuserCompletedEventArgs> GetIeuserCompleted;
 		
-		public event System.EventHandler<GetIeBrokCompletedEventArgs> GetIeBrokCompleted {
-			add {
-				System.EventHandler<GetIeBrokCompletedEventArgs> inValue = this.adyx;
-				System.EventHandler<GetIeBrokCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetIeBrokCompletedEventArgs> eventHandler = (System.EventHandler<GetIeBrokCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyx, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<GetIeBrokCompletedEventArgs> inValue = this.adyx;
-				System.EventHandler<GetIeBrokCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetIeBrokCompletedEventArgs> eventHandler = (System.EventHandler<GetIeBrokCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyx, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<GetIeBrokCompletedEventArgs> GetIeBrokCompleted;
 		
-		public event System.EventHandler<GetBrokMastCompletedEventArgs> GetBrokMastCompleted {
-			add {
-				System.EventHandler<GetBrokMastCompletedEventArgs> inValue = this.adyy;
-				System.EventHandler<GetBrokMastCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetBrokMastCompletedEventArgs> eventHandler = (System.EventHandler<GetBrokMastCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyy, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<GetBrokMastCompletedEventArgs> inValue = this.adyy;
-				System.EventHandler<GetBrokMastCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetBrokMastCompletedEventArgs> eventHandler = (System.EventHandler<GetBrokMastCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyy, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<GetBrokMastCompletedEventArgs> GetBrokMastCompleted;
 		
-		public event System.EventHandler<GetMachconfigureDetailsCompletedEventArgs> GetMachconfigureDetailsCompleted {
-			add {
-				System.EventHandler<GetMachconfigureDetailsCompletedEventArgs> inValue = this.adyz;
-				System.EventHandler<GetMachconfigureDetailsCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetMachconfigureDetailsCompletedEventArgs> eventHandler = (System.EventHandler<GetMachconfigureDetailsCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyz, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<GetMachconfigureDetailsCompletedEventArgs> inValue = this.adyz;
-				System.EventHandler<GetMachconfigureDetailsCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetMachconfigureDetailsCompletedEventArgs> eventHandler = (System.EventHandler<GetMachconfigureDetailsCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adyz, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<GetMachconfigureDetailsCompletedEventArgs> GetMachconfigureDetailsCompleted;
 		
 		/// <summary>
 		/// Branch and user update completions use the identical pattern, with no extra
 		/// synchronisation beyond the interlocked exchange.
 		/// </summary>
-		public event System.EventHandler<UpdateUserBranchMasterCompletedEventArgs> UpdateUserBranchMasterCompleted {
-			add {
-				System.EventHandler<UpdateUserBranchMasterCompletedEventArgs> inValue = this.adza;
-				System.EventHandler<UpdateUserBranchMasterCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<UpdateUserBranchMasterCompletedEventArgs> eventHandler = (System.EventHandler<UpdateUserBranchMasterCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adza, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<UpdateUserBranchMasterCompletedEventArgs> inValue = this.adza;
-				System.EventHandler<UpdateUserBranchMasterCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<UpdateUserBranchMasterCompletedEventArgs> eventHandler = (System.EventHandler<UpdateUserBranchMasterCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adza, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<UpdateUserBranchMasterCompletedEventArgs> UpdateUserBranchMasterCompleted;
 		
-		public event System.EventHandler<UpdateIeuserMasterCompletedEventArgs> UpdateIeuserMasterCompleted {
-			add {
-				System.EventHandler<UpdateIeuserMasterCompletedEventArgs> inValue = this.adzb;
-				System.EventHandler<UpdateIeuserMasterCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<UpdateIeuserMasterCompletedEventArgs> eventHandler = (System.EventHandler<UpdateIeuserMasterCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adzb, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<UpdateIeuserMasterCompletedEventArgs> inValue = this.adzb;
-				System.EventHandler<UpdateIeuserMasterCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<UpdateIeuserMasterCompletedEventArgs> eventHandler = (System.EventHandler<UpdateIeuserMasterCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adzb, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<UpdateIeuserMasterCompletedEventArgs> UpdateIeuserMasterCompleted;
 		
-		public event System.EventHandler<UpdateIeSubBranchMasterCompletedEventArgs> UpdateIeSubBranchMasterCompleted {
-			add {
-				System.EventHandler<UpdateIeSubBranchMasterCompletedEventArgs> inValue = this.adzc;
-				System.EventHandler<UpdateIeSubBranchMasterCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<UpdateIeSubBranchMasterCompletedEventArgs> eventHandler = (System.EventHandler<UpdateIeSubBranchMasterCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adzc, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<UpdateIeSubBranchMasterCompletedEventArgs> inValue = this.adzc;
-				System.EventHandler<UpdateIeSubBranchMasterCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<UpdateIeSubBranchMasterCompletedEventArgs> eventHandler = (System.EventHandler<UpdateIeSubBranchMasterCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adzc, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<UpdateIeSubBranchMasterCompletedEventArgs> UpdateIeSubBranchMasterCompleted;
 		
-		public event System.EventHandler<GetMasterDetailsCompletedEventArgs> GetMasterDetailsCompleted {
-			add {
-				System.EventHandler<GetMasterDetailsCompletedEventArgs> inValue = this.adzd;
-				System.EventHandler<GetMasterDetailsCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetMasterDetailsCompletedEventArgs> eventHandler = (System.EventHandler<GetMasterDetailsCompletedEventArgs>)System.Delegate.Combine(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adzd, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-			remove {
-				System.EventHandler<GetMasterDetailsCompletedEventArgs> inValue = this.adzd;
-				System.EventHandler<GetMasterDetailsCompletedEventArgs> comparand;
-				do {
-					comparand = inValue;
-					System.EventHandler<GetMasterDetailsCompletedEventArgs> eventHandler = (System.EventHandler<GetMasterDetailsCompletedEventArgs>)System.Delegate.Remove(comparand, value);
-					inValue = System.Threading.Interlocked.CompareExchange(ref this.adzd, eventHandler, comparand);
-				}
-				while (((object)inValue != (object)comparand));
-			}
-		}
+		public event System.EventHandler<GetMasterDetailsCompletedEventArgs> GetMasterDetailsCompleted;
 		
 
 		/// <summary>

@@ -442,164 +442,25 @@ namespace FenraTo.UtilityServiceProxy {
         /// lock on this. A handler only runs when code elsewhere in the class reads the backing
         /// field and invokes it, so subscribing alone triggers no call.
         /// </summary>
-        public event System.EventHandler<getCCLookupCompletedEventArgs> getCCLookupCompleted
-        {
-            add
-            {
-                // Lock-free add: read the current handler list once, build a new combined delegate
-                // from that snapshot, then publish it only if the backing field still holds the
-                // same snapshot. Delegates are immutable, so Combine returns a new instance and
-                // never alters a list another thread is reading.
-                System.EventHandler<getCCLookupCompletedEventArgs> getCCLookupCompleted2 = this.aefv;
-                System.EventHandler<getCCLookupCompletedEventArgs> getCCLookupCompleted3;
-                // Each retry starts from the value CompareExchange just returned rather than
-                // re-reading the field. An extra read would waste work and open the same race
-                // window again.
-                do
-                {
-                    getCCLookupCompleted3 = getCCLookupCompleted2;
-                    // Combine with a null snapshot returns value itself, so the first subscriber
-                    // needs no special case. Adding the same handler twice puts it in the list
-                    // twice, and it will run twice.
-                    System.EventHandler<getCCLookupCompletedEventArgs> value2 = (System.EventHandler<getCCLookupCompletedEventArgs>)System.Delegate.Combine(getCCLookupCompleted3, value);
-                    // CompareExchange writes value2 only when the field still equals the snapshot,
-                    // and it always returns what the field held before the call. If another thread
-                    // subscribed or unsubscribed in between, the returned value differs from the
-                    // snapshot, the loop retries with that fresher value, and neither change is
-                    // lost.
-                    getCCLookupCompleted2 = System.Threading.Interlocked.CompareExchange<System.EventHandler<getCCLookupCompletedEventArgs>>(ref this.aefv, value2, getCCLookupCompleted3);
-                }
-                while ((object)getCCLookupCompleted2 != (object)getCCLookupCompleted3);
-            }
-            remove
-            {
-                // Remove follows the same compare-and-swap pattern as add. Delegate.Remove drops
-                // the last occurrence of value from the invocation list. If value is absent or
-                // null, it returns the list unchanged, and the swap then writes back the same
-                // list. When the last handler goes, the result is null, so the field returns to
-                // having no subscribers.
-                System.EventHandler<getCCLookupCompletedEventArgs> getCCLookupCompleted2 = this.aefv;
-                System.EventHandler<getCCLookupCompletedEventArgs> getCCLookupCompleted3;
-                do
-                {
-                    getCCLookupCompleted3 = getCCLookupCompleted2;
-                    System.EventHandler<getCCLookupCompletedEventArgs> value2 = (System.EventHandler<getCCLookupCompletedEventArgs>)System.Delegate.Remove(getCCLookupCompleted3, value);
-                    // The loop ends only once the field held exactly the snapshot used to build
-                    // value2. An unsubscribe that races with a subscribe therefore removes from
-                    // the list that actually includes the other thread's change.
-                    getCCLookupCompleted2 = System.Threading.Interlocked.CompareExchange<System.EventHandler<getCCLookupCompletedEventArgs>>(ref this.aefv, value2, getCCLookupCompleted3);
-                }
-                while ((object)getCCLookupCompleted2 != (object)getCCLookupCompleted3);
-            }
-        }
+        public event System.EventHandler<getCCLookupCompletedEventArgs> getCCLookupCompleted;
 
         /// <summary>
         /// Completion event for importSegregationalloresponse. It uses the same compare-and-swap
         /// add and remove as getCCLookupCompleted.
         /// </summary>
-        public event System.EventHandler<importSegregationalloresponseCompletedEventArgs> importSegregationalloresponseCompleted
-        {
-            add
-            {
-                // Same lock-free subscribe as getCCLookupCompleted, with its own backing field.
-                // Copying this block for a new event means changing both the field read here and
-                // the ref target in CompareExchange. If the two differ, the loop compares against
-                // one field and writes another, and it may never end.
-                System.EventHandler<importSegregationalloresponseCompletedEventArgs> importSegregationalloresponseCompleted2 = this.aefw;
-                System.EventHandler<importSegregationalloresponseCompletedEventArgs> importSegregationalloresponseCompleted3;
-                do
-                {
-                    importSegregationalloresponseCompleted3 = importSegregationalloresponseCompleted2;
-                    System.EventHandler<importSegregationalloresponseCompletedEventArgs> value2 = (System.EventHandler<importSegregationalloresponseCompletedEventArgs>)System.Delegate.Combine(importSegregationalloresponseCompleted3, value);
-                    // Comparison is by reference, which is why both sides are cast to object in
-                    // the loop condition. Delegate equality would compare invocation lists by
-                    // value and could wrongly treat a changed field as unchanged.
-                    importSegregationalloresponseCompleted2 = System.Threading.Interlocked.CompareExchange<System.EventHandler<importSegregationalloresponseCompletedEventArgs>>(ref this.aefw, value2, importSegregationalloresponseCompleted3);
-                }
-                while ((object)importSegregationalloresponseCompleted2 != (object)importSegregationalloresponseCompleted3);
-            }
-            remove
-            {
-                System.EventHandler<importSegregationalloresponseCompletedEventArgs> importSegregationalloresponseCompleted2 = this.aefw;
-                System.EventHandler<importSegregationalloresponseCompletedEventArgs> importSegregationalloresponseCompleted3;
-                do
-                {
-                    importSegregationalloresponseCompleted3 = importSegregationalloresponseCompleted2;
-                    System.EventHandler<importSegregationalloresponseCompletedEventArgs> value2 = (System.EventHandler<importSegregationalloresponseCompletedEventArgs>)System.Delegate.Remove(importSegregationalloresponseCompleted3, value);
-                    importSegregationalloresponseCompleted2 = System.Threading.Interlocked.CompareExchange<System.EventHandler<importSegregationalloresponseCompletedEventArgs>>(ref this.aefw, value2, importSegregationalloresponseCompleted3);
-                }
-                while ((object)importSegregationalloresponseCompleted2 != (object)importSegregationalloresponseCompleted3);
-            }
-        }
+        public event System.EventHandler<importSegregationalloresponseCompletedEventArgs> importSegregationalloresponseCompleted;
 
         /// <summary>
         /// Completion event for SEBIMTFposition. This client does not declare a synchronous method
         /// of that name, so the event depends on other code raising it.
         /// </summary>
-        public event System.EventHandler<SEBIMTFpositionCompletedEventArgs> SEBIMTFpositionCompleted
-        {
-            add
-            {
-                // Lock-free subscribe for SEBIMTFpositionCompleted. The pattern is identical to
-                // the other events, so adding a handler never takes a lock and cannot block a
-                // thread that is raising or changing another event.
-                System.EventHandler<SEBIMTFpositionCompletedEventArgs> SEBIMTFpositionCompleted2 = this.aefx;
-                System.EventHandler<SEBIMTFpositionCompletedEventArgs> SEBIMTFpositionCompleted3;
-                do
-                {
-                    SEBIMTFpositionCompleted3 = SEBIMTFpositionCompleted2;
-                    System.EventHandler<SEBIMTFpositionCompletedEventArgs> value2 = (System.EventHandler<SEBIMTFpositionCompletedEventArgs>)System.Delegate.Combine(SEBIMTFpositionCompleted3, value);
-                    SEBIMTFpositionCompleted2 = System.Threading.Interlocked.CompareExchange<System.EventHandler<SEBIMTFpositionCompletedEventArgs>>(ref this.aefx, value2, SEBIMTFpositionCompleted3);
-                }
-                while ((object)SEBIMTFpositionCompleted2 != (object)SEBIMTFpositionCompleted3);
-            }
-            remove
-            {
-                System.EventHandler<SEBIMTFpositionCompletedEventArgs> SEBIMTFpositionCompleted2 = this.aefx;
-                System.EventHandler<SEBIMTFpositionCompletedEventArgs> SEBIMTFpositionCompleted3;
-                do
-                {
-                    SEBIMTFpositionCompleted3 = SEBIMTFpositionCompleted2;
-                    System.EventHandler<SEBIMTFpositionCompletedEventArgs> value2 = (System.EventHandler<SEBIMTFpositionCompletedEventArgs>)System.Delegate.Remove(SEBIMTFpositionCompleted3, value);
-                    SEBIMTFpositionCompleted2 = System.Threading.Interlocked.CompareExchange<System.EventHandler<SEBIMTFpositionCompletedEventArgs>>(ref this.aefx, value2, SEBIMTFpositionCompleted3);
-                }
-                while ((object)SEBIMTFpositionCompleted2 != (object)SEBIMTFpositionCompleted3);
-            }
-        }
+        public event System.EventHandler<SEBIMTFpositionCompletedEventArgs> SEBIMTFpositionCompleted;
 
         /// <summary>
         /// Completion event for Ftderivativesposition. Like the other events, it only holds
         /// handlers, and raising it happens elsewhere.
         /// </summary>
-        public event System.EventHandler<FtderivativespositionCompletedEventArgs> FtderivativespositionCompleted
-        {
-            add
-            {
-                // Lock-free subscribe for FtderivativespositionCompleted. The snapshot and the
-                // CompareExchange target must both be this event's own field.
-                System.EventHandler<FtderivativespositionCompletedEventArgs> FtderivativespositionCompleted2 = this.aefy;
-                System.EventHandler<FtderivativespositionCompletedEventArgs> FtderivativespositionCompleted3;
-                do
-                {
-                    FtderivativespositionCompleted3 = FtderivativespositionCompleted2;
-                    System.EventHandler<FtderivativespositionCompletedEventArgs> value2 = (System.EventHandler<FtderivativespositionCompletedEventArgs>)System.Delegate.Combine(FtderivativespositionCompleted3, value);
-                    FtderivativespositionCompleted2 = System.Threading.Interlocked.CompareExchange<System.EventHandler<FtderivativespositionCompletedEventArgs>>(ref this.aefy, value2, FtderivativespositionCompleted3);
-                }
-                while ((object)FtderivativespositionCompleted2 != (object)FtderivativespositionCompleted3);
-            }
-            remove
-            {
-                System.EventHandler<FtderivativespositionCompletedEventArgs> FtderivativespositionCompleted2 = this.aefy;
-                System.EventHandler<FtderivativespositionCompletedEventArgs> FtderivativespositionCompleted3;
-                do
-                {
-                    FtderivativespositionCompleted3 = FtderivativespositionCompleted2;
-                    System.EventHandler<FtderivativespositionCompletedEventArgs> value2 = (System.EventHandler<FtderivativespositionCompletedEventArgs>)System.Delegate.Remove(FtderivativespositionCompleted3, value);
-                    FtderivativespositionCompleted2 = System.Threading.Interlocked.CompareExchange<System.EventHandler<FtderivativespositionCompletedEventArgs>>(ref this.aefy, value2, FtderivativespositionCompleted3);
-                }
-                while ((object)FtderivativespositionCompleted2 != (object)FtderivativespositionCompleted3);
-            }
-        }
+        public event System.EventHandler<FtderivativespositionCompletedEventArgs> FtderivativespositionCompleted;
 
     }
 }

@@ -48,36 +48,17 @@ namespace FenraTo.UtilityServiceProxy {
         /// completed notice keeps an independent subscriber list. Pairing an event with the wrong
         /// field would deliver one call's results to another call's listeners.
         /// </summary>
-        public event System.EventHandler<BseAuctionFileTransferCompletedEventArgs> BseAuctionFileTransferCompleted {
-            // The field is passed by ref so the helper swaps this event's own list, not a copy.
-            add { AddCompletedHandler(ref aejm, value); }
-            remove { RemoveCompletedHandler(ref aejm, value); }
-        }
+        public event System.EventHandler<BseAuctionFileTransferCompletedEventArgs> BseAuctionFileTransferCompleted;
 
-        public event System.EventHandler<getReversepaymentdetCompletedEventArgs> getReversepaymentdetCompleted {
-            add { AddCompletedHandler(ref aejn, value); }
-            remove { RemoveCompletedHandler(ref aejn, value); }
-        }
+        public event System.EventHandler<getReversepaymentdetCompletedEventArgs> getReversepaymentdetCompleted;
 
-        public event System.EventHandler<ExportReversepaymentCompletedEventArgs> ExportReversepaymentCompleted {
-            add { AddCompletedHandler(ref aejo, value); }
-            remove { RemoveCompletedHandler(ref aejo, value); }
-        }
+        public event System.EventHandler<ExportReversepaymentCompletedEventArgs> ExportReversepaymentCompleted;
 
-        public event System.EventHandler<GetMasterdetCompletedEventArgs> GetMasterdetCompleted {
-            add { AddCompletedHandler(ref aejp, value); }
-            remove { RemoveCompletedHandler(ref aejp, value); }
-        }
+        public event System.EventHandler<GetMasterdetCompletedEventArgs> GetMasterdetCompleted;
 
-        public event System.EventHandler<UpdatereversalpayreqCompletedEventArgs> UpdatereversalpayreqCompleted {
-            add { AddCompletedHandler(ref aejq, value); }
-            remove { RemoveCompletedHandler(ref aejq, value); }
-        }
+        public event System.EventHandler<UpdatereversalpayreqCompletedEventArgs> UpdatereversalpayreqCompleted;
 
-        public event System.EventHandler<GetDealerclmappingCompletedEventArgs> GetDealerclmappingCompleted {
-            add { AddCompletedHandler(ref aejr, value); }
-            remove { RemoveCompletedHandler(ref aejr, value); }
-        }
+        public event System.EventHandler<GetDealerclmappingCompletedEventArgs> GetDealerclmappingCompleted;
         public event System.EventHandler<InvclientParticipantcodeCompletedEventArgs> InvclientParticipantcodeCompleted;
         public event System.EventHandler<InvautoSqroffenabledCompletedEventArgs> InvautoSqroffenabledCompleted;
         public event System.EventHandler<InvclientsegmentenabledCompletedEventArgs> InvclientsegmentenabledCompleted;
