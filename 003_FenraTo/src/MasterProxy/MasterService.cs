@@ -11,7 +11,7 @@ namespace FenraTo.MasterProxy
     /// WCF Master Service contract interface providing master data operations.
     /// </summary>
     [ServiceContract(ConfigurationName = "MasterProxy.MasterService")]
-    public interface MasterService
+    public partial interface MasterService
     {
         /// <summary>
         /// Retrieves reference master data for the specified client security.
