@@ -12,13 +12,9 @@ using System.Security.Cryptography.X509Certificates;
 using System.ServiceModel;
 using System.Xml.Serialization;
 using FenraTo.MainReportProxy;
-using LD.Hub.Controller.EntityModel;
 using Model;
-using COMMON;
 using Model;
-using LD.Classes;
 using System.ServiceModel.Description;
-using LD.Hub.ModelBase;
 
 namespace FenraTo.MainReportProxy
 {
@@ -160,9 +156,7 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllBankRecoSummary(CurrentUserObj).ExportExcBankAccBal(tdTransactiondate, tcXmlFile, tccircularid, tcDocpath, tcoptiontype, cscripcode, out excdownload);
-                    }
+                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         MainReportsServiceClient reportsClient = ServiceFactory.CreateMainReportsClient();

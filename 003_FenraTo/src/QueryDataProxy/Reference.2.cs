@@ -5,53 +5,6 @@ namespace FenraTo.QueryDataProxy {
 
     public partial interface QuanevoDataService {
         
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getSettlementDetails", ReplyAction="http://tempuri.org/QuanevoDataService/getSettlementDetailsResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getSettlementDetailsAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string OptionName);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getProbableShortage", ReplyAction="http://tempuri.org/QuanevoDataService/getProbableShortageResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getProbableShortageAsync(Model.ShortageDeliveryEntity param);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getShortageDelivery", ReplyAction="http://tempuri.org/QuanevoDataService/getShortageDeliveryResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getShortageDeliveryAsync(int tnAngleselection, int tnDatasessionid, string tcBackEnd, string tcMainstring, string tcSubstring, int tnOnlymismatch, string tcShortagecriteria, string tcExchangecode, string tcBooktypecode, int tnStartsettlement, string tcNodelfilter, string tcPhysicalfilter, string tcDematfilter, string tcSettlementfilter, string tcExcelFileName, string tcFirmFilter, string tcProductfilter, System.DateTime tdMarketdate);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getShortDeliveryDosFile", ReplyAction="http://tempuri.org/QuanevoDataService/getShortDeliveryDosFileResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getShortDeliveryDosFileAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getProbableShortDosFile", ReplyAction="http://tempuri.org/QuanevoDataService/getProbableShortDosFileResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getProbableShortDosFileAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/GetShortageReportName", ReplyAction="http://tempuri.org/QuanevoDataService/GetShortageReportNameResponse")]
-        System.Threading.Tasks.Task<string> GetShortageReportNameAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getAllCompanies", ReplyAction="http://tempuri.org/QuanevoDataService/getAllCompaniesResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getAllCompaniesAsync();
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getBenMaster", ReplyAction="http://tempuri.org/QuanevoDataService/getBenMasterResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getBenMasterAsync();
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getStockAcrossBeneficiary", ReplyAction="http://tempuri.org/QuanevoDataService/getStockAcrossBeneficiaryResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getStockAcrossBeneficiaryAsync(string tcExchangecode, string tcBendpcode, string tcBendpid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdMarketdate, string tcStartcode, string tcEndcode, string tcBackend, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireexchange, int tnEntiredp, int tnEntiredate, int tnEntireclients, int tnLasclients, int tnLastvaluation, int tnIlliquidpickup, System.DateTime tdIlliquiddate, string tcPerPoastring, string ExcelFileName, int tnEntirescrips, string tcStartscripcode, string tcEndscripcode, int tnEntireproduct, string tcProductcode, int tnSebimtfclients);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getBeneficiaryPOADosFile", ReplyAction="http://tempuri.org/QuanevoDataService/getBeneficiaryPOADosFileResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getBeneficiaryPOADosFileAsync(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, string tcExchangecode, string tcBendpcode, string tcBendpid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdMarketdate, string tcStartcode, string tcEndcode, string tcBackend, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireexchange, int tnEntiredp, int tnEntiredate, int tnEntireclients, int tnLasclients, int tnLastvaluation, int tnIlliquidpickup, System.DateTime tdIlliquiddate, string tcPerPoastring, Model.BeneficiaryPOAStockEntity o, int tnEntirescrips, string tcStartscripcode, string tcEndscripcode, int tnEntireproduct, string tcProductcode, int tnSebimtfclients);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/getClientAccFilter", ReplyAction="http://tempuri.org/QuanevoDataService/getClientAccFilterResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> getClientAccFilterAsync(int tnAngleselection, string lcFilter);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/ClientControlDetails", ReplyAction="http://tempuri.org/QuanevoDataService/ClientControlDetailsResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> ClientControlDetailsAsync();
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/ClientControlExchPref", ReplyAction="http://tempuri.org/QuanevoDataService/ClientControlExchPrefResponse")]
-        System.Threading.Tasks.Task<Model.clsZipFile> ClientControlExchPrefAsync();
-
-        [System.ServiceModel.OperationContractAttribute(Action = "http://tempuri.org/QuanevoDataService/ClientControl", ReplyAction = "http://tempuri.org/QuanevoDataService/ClientControlResponse")]
-        System.Threading.Tasks.Task<ClientControlResponse> ClientControlAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorefirmnumber, int tnIgnoresubbroker, System.DateTime tdSpandate, int tnApplycredit, int tnIncludebenbalance, System.DateTime tdPoadate, string tcFirmfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFamilyfilter, string tcSubgroupfilter, string tcTeamleaderfilter, string tcIntroducerfilter, string tcRelmanagerfilter, string tcDealerfilter, System.DateTime tdMarketdate, int tnUptodate, string PreFinancialYear, int tnApprovedscrips);
-        
-        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/QuanevoDataService/Clientcontrolbreakup", ReplyAction="http://tempuri.org/QuanevoDataService/ClientcontrolbreakupResponse")]
-        Model.clsZipFile Clientcontrolbreakup(out string p_OutputType, int tnAngleselection, string tcMainstring, string tcSubstring, string tcFirmFilter, System.DateTime tdPoadate, int tnProductgroup, string tcClientcode, string tcBranchcode, int tnIgnorecusaaccount, double tnAboveage, System.DateTime tdMarketdate, System.DateTime tdSpandate);
-
-        [System.ServiceModel.OperationContractAttribute(Action = "http://tempuri.org/QuanevoDataService/Clientcontrolbreakup", ReplyAction = "http://tempuri.org/QuanevoDataService/ClientcontrolbreakupResponse")]
-        System.Threading.Tasks.Task<ClientcontrolbreakupResponse> ClientcontrolbreakupAsync(int tnAngleselection, string tcMainstring, string tcSubstring, string tcFirmFilter, System.DateTime tdPoadate, int tnProductgroup, string tcClientcode, string tcBranchcode, int tnIgnorecusaaccount, double tnAboveage, System.DateTime tdMarketdate, System.DateTime tdSpandate);
     }
 
     /// <remarks/>
@@ -450,9 +403,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getSettlementDetails(this.tnDatasessionid, this.tnAngleselection, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.OptionName);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getSettlementDetails(this.tnDatasessionid, this.tnAngleselection, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.OptionName);
                     }
@@ -485,9 +436,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getProbableShortage(this.param);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getProbableShortage(this.param);
                     }
@@ -537,9 +486,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortageDelivery(this.tnAngleselection, this.tnDatasessionid, this.tcBackEnd, this.tcMainstring, this.tcSubstring, this.tnOnlymismatch, this.tcShortagecriteria, this.tcExchangecode, this.tcBooktypecode, this.tnStartsettlement, this.tcNodelfilter, this.tcPhysicalfilter, this.tcDematfilter, this.tcSettlementfilter, this.tcExcelFileName, this.tcFirmFilter, this.tcProductfilter, this.tdMarketdate, false);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getShortageDelivery(this.tnAngleselection, this.tnDatasessionid, this.tcBackEnd, this.tcMainstring, this.tcSubstring, this.tnOnlymismatch, this.tcShortagecriteria, this.tcExchangecode, this.tcBooktypecode, this.tnStartsettlement, this.tcNodelfilter, this.tcPhysicalfilter, this.tcDematfilter, this.tcSettlementfilter, this.tcExcelFileName, this.tcFirmFilter, this.tcProductfilter, this.tdMarketdate);
                     }
@@ -572,9 +519,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortDeliveryDosFile(this.objShortageDeliveryEntity);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getShortDeliveryDosFile(this.objShortageDeliveryEntity);
                     }
@@ -607,9 +552,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getProbableShortDosFile(this.objShortageDeliveryEntity);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getProbableShortDosFile(this.objShortageDeliveryEntity);
                     }
@@ -642,10 +585,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        Model.ShortageDeliveryEntity entity = this.objShortageDeliveryEntity;
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortageDeliveryRpt(entity.AngleSelection, 1, "Oracle", " ", " ", 1, entity.TransactionType, entity.ExchangeCode, entity.BookType, entity.Settlement, entity.NodelFilter, entity.PhysicalFilter, entity.DematFilter, entity.SettlementFilter, string.Empty, entity.tcProductfilter, entity.tdMarketdate, entity);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.GetShortageReportName(this.objShortageDeliveryEntity);
                     }
@@ -677,9 +617,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getAllCompanies();
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getAllCompanies();
                     }
@@ -711,9 +649,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBenMaster();
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getBenMaster();
                     }
@@ -776,9 +712,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBeneficiaryGrid(this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.ExcelFileName, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getStockAcrossBeneficiary(this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.ExcelFileName, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
                     }
@@ -845,9 +779,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBeneficiaryPOADosFile(this.ctxtFilename, this.p_OutputType, this.tnCopies, this.telnoFen, this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.o, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getBeneficiaryPOADosFile(this.ctxtFilename, this.p_OutputType, this.tnCopies, this.telnoFen, this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.o, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
                     }
@@ -881,9 +813,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getClientAccFilter(this.tnAngleselection, this.lcFilter);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getClientAccFilter(this.tnAngleselection, this.lcFilter);
                     }
@@ -915,9 +845,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControlDetails();
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.ClientControlDetails();
                     }
@@ -949,9 +877,7 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControlExchPref();
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.ClientControlExchPref();
                     }
@@ -1015,9 +941,7 @@ namespace FenraTo.QueryDataProxy {
                 completion.mResult = null;
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControl(this.tdStartdate, this.tdEnddate, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnIgnorefirmnumber, this.tnIgnoresubbroker, this.tdSpandate, this.tnApplycredit, this.tnIncludebenbalance, this.tdPoadate, this.tcFirmfilter, this.tnEntireZone, this.tcZoneFilter, this.tnEntireRegion, this.tcRegionfilter, this.tnEntirebranch, this.tcBranchfilter, this.tcFamilyfilter, this.tcSubgroupfilter, this.tcTeamleaderfilter, this.tcIntroducerfilter, this.tcRelmanagerfilter, this.tcDealerfilter, this.tdMarketdate, this.tnUptodate, this.PreFinancialYear, ref completion.p_OutputType, this.tnApprovedscrips, false);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.ClientControl(out completion.p_OutputType, this.tdStartdate, this.tdEnddate, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnIgnorefirmnumber, this.tnIgnoresubbroker, this.tdSpandate, this.tnApplycredit, this.tnIncludebenbalance, this.tdPoadate, this.tcFirmfilter, this.tnEntireZone, this.tcZoneFilter, this.tnEntireRegion, this.tcRegionfilter, this.tnEntirebranch, this.tcBranchfilter, this.tcFamilyfilter, this.tcSubgroupfilter, this.tcTeamleaderfilter, this.tcIntroducerfilter, this.tcRelmanagerfilter, this.tcDealerfilter, this.tdMarketdate, this.tnUptodate, this.PreFinancialYear, this.tnApprovedscrips);
                     }
@@ -1063,9 +987,7 @@ namespace FenraTo.QueryDataProxy {
                 completion.mResult = null;
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).Clientcontrolbreakup(this.tnAngleselection, this.tcMainstring, this.tcSubstring, this.tcFirmFilter, this.tdPoadate, this.tnProductgroup, this.tcClientcode, this.tcBranchcode, this.tnIgnorecusaaccount, this.tnAboveage, this.tdMarketdate, this.tdSpandate);
-                    } else {
+                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.Clientcontrolbreakup(this.tnAngleselection, this.tcMainstring, this.tcSubstring, this.tcFirmFilter, this.tdPoadate, this.tnProductgroup, this.tcClientcode, this.tcBranchcode, this.tnIgnorecusaaccount, this.tnAboveage, this.tdMarketdate, this.tdSpandate);
                     }
