@@ -12,7 +12,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosBankrecoSummary(tdRecouptodate, tnRecomade, tnFileType, tncopies, tcFirmname, tcfilename, ref _OutputType, tnDaytodaypledge, tcCommodityfirmnumber, PreFinancialYear, tnMg13varfile);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosBankrecoSummary(out _OutputType, tdRecouptodate, tnRecomade, tnFileType, tncopies, tcFirmname, tcfilename, tnDaytodaypledge, tcCommodityfirmnumber, PreFinancialYear, tnMg13varfile);
@@ -40,7 +42,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosCashbankcheckermaker(tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnFileType, tncopies, tcfilename, tcVoucherTyp, PreFinancialYear, ref _OutputType);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosCashbankcheckermaker(out _OutputType, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnFileType, tncopies, tcfilename, tcVoucherTyp, PreFinancialYear);
@@ -68,7 +72,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getCashBankLOGReport(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref _OutputType);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getCashBankLOGReport(out _OutputType, tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear);
@@ -96,7 +102,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosCBankStatement(tcCashbankcode, tdStartdate, tdEnddate, tnOpeningbalance, tcBankName, OptionTyp, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref _OutputType);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosCBankStatement(out _OutputType, tcCashbankcode, tdStartdate, tdEnddate, tnOpeningbalance, tcBankName, OptionTyp, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear);
@@ -124,7 +132,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosReportJournalvoucher(tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref _OutputType);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosReportJournalvoucher(out _OutputType, tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear);
@@ -152,7 +162,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.GetDosISINMaster(tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname, ref _OutputType);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.GetDosISINMaster(out _OutputType, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname);
@@ -180,7 +192,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDerivativeDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen, lcMainString, tnFileType);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDerivativeDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen, lcMainString, tnFileType);
@@ -237,7 +251,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.GetSpanMarginReportName(ClientCode, objClientSpanMarginCriteria, tlBrowseData);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.GetSpanMarginReportName(ClientCode, objClientSpanMarginCriteria, tlBrowseData);
@@ -265,7 +281,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.ExportSpanMarginRpt(objClientSpanMarginCriteria, tlBrowseData);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.ExportSpanMarginRpt(objClientSpanMarginCriteria, tlBrowseData);
@@ -293,7 +311,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosSaudaregister(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, tnZeroBrokerage, ref _OutputType, tnOnlyError);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosSaudaregister(out _OutputType, tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, tnZeroBrokerage, tnOnlyError);
@@ -321,7 +341,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosReportSettelmentMaster(tcExchange, tcBooktype, tnFileType, tncopies, tcfilename, ref _OutputType);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosReportSettelmentMaster(out _OutputType, tcExchange, tcBooktype, tnFileType, tncopies, tcfilename);
@@ -349,7 +371,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDuplicateID(tnAngleselection, lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, p_OutputType);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDuplicateID(tnAngleselection, lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, p_OutputType);
@@ -377,7 +401,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getStockLimitViolation(tcfirmnumber, tdPOAdate, tnIgnorefirm, tcNBFCfirmnumber, tnAscendingorder, tcOrderwise);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getStockLimitViolation(tcfirmnumber, tdPOAdate, tnIgnorefirm, tcNBFCfirmnumber, tnAscendingorder, tcOrderwise);
@@ -405,7 +431,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.DownloadPDF(DocUrl, Offset, BufferSize);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.DownloadPDF(DocUrl, Offset, BufferSize);
@@ -433,7 +461,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getBulkdealdetails(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getBulkdealdetails(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring);
@@ -461,7 +491,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService srv = new SolvoRa.Report.ReportService.MyService(CurrentUserObj); _Result = srv.getDosBulkDealsReport(FileName, TransactionDate, tcAction, tnNoOfCopies, Settlement, RunDate, RunTime, BulkTrades, cOutputFileName);
+                    }
                     else
                     {
                         _SubResult = ServiceFactory.CreateMyReportsClient(); _Result = _SubResult.getDosBulkDealsReport(FileName, TransactionDate, tcAction, tnNoOfCopies, Settlement, RunDate, RunTime, BulkTrades, cOutputFileName);

@@ -26,7 +26,13 @@ namespace FenraTo.ReportDataProxy {
                         // process with the current user. Otherwise a new remote client is created
                         // from the factory for this one call.
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            // This method and BillSummaryAsync both end up in BillSummary with the
+                            // same arguments. The only difference is which completion event is
+                            // raised, so callers choose the overload by the event they listen to.
+                            mResult = proxy.BillSummary(tcBackend, tnDatasessionid, tcDbfalias, tnIncludejv, tnAngleselection, tcBillsumfilter, tcLedgersumfilter, tdLedgerdate, tnClearbalance, tdTransactiondate);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -71,7 +77,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.BillSummary(tcBackend, tnDatasessionid, tcDbfalias, tnIncludejv, tnAngleselection, tcBillsumfilter, tcLedgersumfilter, tdLedgerdate, tnClearbalance, tdTransactiondate);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -137,7 +146,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.GetConfirmReportName(objNotionalProfitLoss);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -165,7 +177,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.GetNotionalReportName(objNotionalProfitLoss);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -197,7 +212,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.GetNotionalEmailSend(objNotionalProfitLoss);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -229,7 +247,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.GetTxnClientEmailSend(objNotionalProfitLoss);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -260,7 +281,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.ExportNotionalProfitLossRpt(objNotionalProfitLoss);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -288,7 +312,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.GetTxnReportName(objNotionalProfitLoss);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -320,7 +347,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.ExporttransactionRpt(objNotionalProfitLoss);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -348,7 +378,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.GetBrokTallyReportName(objBrokTallyCriteria);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -380,7 +413,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.getFinStatmntDatFiles(objFinanceFilterCriteria, objFinanceGridCriteria, tcFileLocation);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -414,7 +450,13 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            // The in-process service takes ClientDet by ref, so the null passed in
+                            // here is visible to it. The remote client in the other branch takes
+                            // it as out.
+                            mResult = proxy.GetFinancialReportName(objFinanceFilterCriteria, objFinanceGridCriteria, IsLedgerTableUsed, ref ClientDet);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -451,7 +493,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.GetFinancialReportNameOrg(objFinanceFilterCriteria, objFinanceGridCriteria);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -481,7 +526,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.ExportFinancialReport(objFinanceFilterCriteria, objFinanceGridCriteria);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -543,7 +591,13 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            // The in-process service takes extra trailing parameters that the
+                            // remote operation lacks. They are filled with fixed values here, so
+                            // callers of this method cannot set them.
+                            mResult = proxy.getBritevanFinancialstatementPDF(tcClientcode, tdStartdate, tdEnddate, p_UserName, p_Password, p_DataString, p_FirmNumber, p_FinancialYear, "", "", 0, "", "");
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -575,7 +629,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.getBritevanGlobalCashfostatementPDF(tcClientcode, tdStartdate, tdEnddate, p_UserName, p_Password, p_DataString, p_FirmNumber, p_FinancialYear);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -607,7 +664,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.getBritevanContractFilePDF(tcClientcode, tdStartdate, tdEnddate, p_UserName, p_Password, p_DataString, p_FirmNumber, p_FinancialYear, tnCommodityMergedContract);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -638,7 +698,10 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            SolvoRa.Report.ReportService.MyService proxy = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                            mResult = proxy.GetProbableShortageReport(objShortageDeliveryEntity);
+                        }
                         else
                         {
                             MyServiceClient client = ServiceFactory.CreateMyReportsClient();

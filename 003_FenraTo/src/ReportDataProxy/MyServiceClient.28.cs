@@ -10,7 +10,13 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             System.String retVal = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    // In-process mode builds a new service object for every request and hands it
+                    // the current user. The remote branch instead gets a new client from the
+                    // factory each time. Both branches must stay in step: the same inputs, and a
+                    // result of the same type.
+                    retVal = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetShortageReportName(objShortageDeliveryEntity);
+                }
                 else {
                     client = ServiceFactory.CreateMyReportsClient();
                     retVal = client.GetShortageReportName(objShortageDeliveryEntity);
@@ -51,7 +57,12 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    // Here the inputs come first and the out parameters last. In the remote call
+                    // the five out parameters come before the inputs. When a parameter is added,
+                    // keep each call matched to its own signature.
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).RefreshBenChgParam(vBenCharParam,  cOptionName,LDDalvezoBranch,out tcOutputfile,out SaveFile,out jvSaveFileMsg,out dpSaveFileMsg,out CsvFileName);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -81,7 +92,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).BenChgCSV(CsvFileName, OptionName);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -106,7 +119,11 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    // ListCode is handed over as it stands. Anything the in-process service does
+                    // to the list is visible to the caller's copy.
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetBenificiaryClientPDF(tdStartdate,tdEnddate, telnoFen, filename, clientWise, Address1, address2, cBothSide, bBenToPool, bOffMkt,bIntSettle,tdEntryDate,ListCode,RangeType);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -130,7 +147,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetSpaninterestcalculationPDF(firm, tdStartdate, tdEnddate, tnCreditInterest, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tnChargeabove, telnoFen, filename, clientWise, Address1, address2);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -154,7 +173,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetPayoutInstruction(tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -182,7 +203,11 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    // vuserState is sent to the service as ordinary request data. userState is
+                    // never sent and only comes back on the completion event.
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getPayoutInstructionDosFile(_listFileName, Depositor, DPID, ExecutionDate, cOutputFileName, tnNoOfCopies, tcAction,vuserState,ExtraBlankLine,DpName);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -207,7 +232,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetActualDematData(  tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -233,7 +260,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getActualDematDataDosFile(_listFileName, Depositor, DPID, CMCLIENTID, MarketType, ExecutionDate, ForLast, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, ExtraBlankLine);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -258,7 +287,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetInterSettlementTransfer(tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -284,7 +315,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getInterSettlementDosFile(Depositor, DPID, FileName, ExecutionDate, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -309,7 +342,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getAMLDosFile( cOutputFileName, tnNoOfCopies,tcCompnayName, tcAction);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -334,7 +369,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getChequeDosFile(cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -358,7 +395,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getCTCLDosFile(cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -382,7 +421,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getMVMDosFile(cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -407,7 +448,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getHolidayDosFile(cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, OptionName);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();
@@ -431,7 +474,9 @@ namespace FenraTo.ReportDataProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    result = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getInvestorDosFile(cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                }
                 else
                 {
                     client = ServiceFactory.CreateMyReportsClient();

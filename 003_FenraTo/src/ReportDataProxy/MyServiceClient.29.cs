@@ -23,7 +23,9 @@ namespace FenraTo.ReportDataProxy {
                     // TwoTier selects in-process execution: the report service is built directly
                     // with the current user object and no remote call is made.
                     if (this.auwa.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.auwa.CurrentUserObj).getNotesDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                        }
                         else
                         {
                             // Otherwise a client for the remote service is created for this
@@ -111,7 +113,9 @@ namespace FenraTo.ReportDataProxy {
                     // Same choice as the other runners: in process with the current user when
                     // TwoTier is set, otherwise through a fresh remote client.
                     if (this.client.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).getPledgeeDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                        }
                         else
                         {
                             lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -180,7 +184,18 @@ namespace FenraTo.ReportDataProxy {
                 
                 try {
                     if (this.client.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            // The in-process method takes the out parameters last and gives the
+                            // role buttons as an array in RoleButtonArrey; the remote contract
+                            // puts the out parameters first. Keep each argument order matched to
+                            // its own signature.
+                            startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).getPledgeeMaster(RecordNum, AllRecords, tcCalledFor, out startActions.count,out this.client.RoleButtonArrey);
+                            // The array is copied into the RoleButton list so both paths leave the
+                            // buttons in the same field that the completion reads. If the call
+                            // throws first, this copy does not happen and RoleButton keeps its
+                            // earlier value.
+                            this.client.RoleButton = new System.Collections.Generic.List<string>(this.client.RoleButtonArrey);
+                        }
                         else
                         {
                             lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -256,7 +271,9 @@ namespace FenraTo.ReportDataProxy {
                     // TwoTier keeps the work in this process under the current user; otherwise a
                     // remote client is created for this call.
                     if (this.client.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).getRiskProfileDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                        }
                         else
                         {
                             lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -339,7 +356,12 @@ namespace FenraTo.ReportDataProxy {
                 
                 try {
                     if (this.client.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            // The in-process and remote argument lists must stay in the same
+                            // order, because several neighbouring parameters share a type and a
+                            // swap would still compile.
+                            startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).OpeningLetter(StartDate, EndDate, JobExchange, JobBookTypeCode, DelExchange, DelBookTypeCode, FutJobExchange, tcFutjobbooktypecode, ClientFilter, ClientNameStartFilter, ClientNameEndFilter, tcOptionSelected);
+                        }
                         else
                         {
                             lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -408,7 +430,12 @@ namespace FenraTo.ReportDataProxy {
                 
                 try {
                     if (this.client.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            // FileName comes before tcOutputFileName in both calls; keep them in
+                            // that order, since both are strings and a swap would not be caught by
+                            // the compiler.
+                            startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).OpeningLetterDosFile(FileName,tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, RunDate, RunTime);
+                        }
                         else
                         {
                             lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -486,7 +513,11 @@ namespace FenraTo.ReportDataProxy {
                 
                 try {
                     if (this.client.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            // Twelve positional arguments, several of them strings next to each
+                            // other; both calls must keep the same order.
+                            startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).GetSegmentClosureList(lnEntireclient, tcClientFilter, lcStartClient, lcEndClient, lnEntiredate, ldStartClosedt, ldEndClosedt, lcExchfilter, lcSegmentfilter, lbAcclosure, OptionName,tcOptionType);
+                        }
                         else
                         {
                             lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -556,7 +587,11 @@ namespace FenraTo.ReportDataProxy {
                 
                 try {
                     if (this.client.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            // Both paths must use this argument order; it is not the same as the
+                            // other print-file calls.
+                            startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).SegmentClosureDosFile(FileName, tcOutputFileName, tnNoOfCopies, tcOutput, tcCompnayName, RunDate, RunTime,lcSpecialmsg);
+                        }
                         else
                         {
                             lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -664,7 +699,12 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Many of these are adjacent int flags and adjacent strings, so a
+                        // reordering would compile but pass values to the wrong parameters. Keep
+                        // both calls identical in order.
+                        startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).getFinancialsummary(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorestartdate, tnIgnoreExchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, gcTelnoFen, lcReportSelect, lcBalCheck, OptType, tnClubotheraccounts, tnClubmarginaccounts, PreFinancialYear, tnIgnoreSubBroker);
+                    }
                     else
                     {
                         lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -778,7 +818,11 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The argument order here differs from the financial summary; keep both
+                        // calls in step with each other and not with that method.
+                        startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).getcurrentandfuturedrcr(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tdLastdate, tnIgnoreExchange, tcSegmentselection, tcFirmFilter, tcProductfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchfilter, tnEntireexchange, tcExchangecode, lcReportSelect, lcBalCheck, tnIncludeholidays, PreFinancialYear);
+                    }
                     else
                     {
                         lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -887,7 +931,11 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (this.client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The six exchange strings are positional, so their order decides which
+                        // slot each exchange fills on the service side.
+                        startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).getExchangewisedrcr(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcClientfilter, tcFirmFilter, tcProductfilter, tcFirstexchange, tcSecondexchange, tcThirdexchange, tcFourthexchange, tcFifthexchange, tcSixthexchange, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchFilter, tnIgnoreSubBrok, tnReportOutput, PreFinancialYear);
+                    }
                     else
                     {
                         lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -983,7 +1031,11 @@ namespace FenraTo.ReportDataProxy {
                 
                 try {
                     if (this.client.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            // The order starts with tnDatasessionid, unlike the other summaries;
+                            // keep both paths matching this signature.
+                            startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).getMultiFirmTrial(tnDatasessionid, tdStartdate, tdEnddate, tnAngleselection, tcDbfalias, tcBackend, tcHavingfilter, tnGreaterthanzero, tcMainstring, tcSubstring, tcProductfilter, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchFilter, tnReportOutput, lcBalCheck, PreFinancialYear);
+                        }
                         else
                         {
                             lcSVCClient = ServiceFactory.CreateMyReportsClient();
@@ -1081,7 +1133,11 @@ namespace FenraTo.ReportDataProxy {
                 
                 try {
                     if (this.client.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            // The two bill dates come after the region filter, and both are
+                            // DateTime values, so swapping them would compile without error.
+                            startActions.mResult = new SolvoRa.Report.ReportService.MyService(this.client.CurrentUserObj).getFinforSummary(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tdCashBillDate, tdFoBillDate, gcTelnoFen, lcReportSelect, lcBalCheck, OptType);
+                        }
                         else
                         {
                             lcSVCClient = ServiceFactory.CreateMyReportsClient();

@@ -12,7 +12,9 @@ namespace FenraTo.ReportDataProxy {
             Model.clsZipFile result = null;
             string vXmlFileName = string.Empty;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    result = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj).derpossummary(state.tnDatasessionid, state.tcExchangecode, state.tcBooktypecode, state.tnVallan, state.tdTransactiondate, state.tcDbfalias, state.tnAngleselection, state.tcBackend, state.tnOnlyfofa, state.tdFinancedate, state.tnExcludebillspan, state.tlFamily, state.tnOnlyviolation, state.tnViolationamount, state.tcOrderdataby, state.tnIgnoresubbroker, state.tnClienttrades, state.tnFoStocks, state.tnMarginstock, state.tcSettlementfilter, state.tnIlliquidpickup, state.tdIlliquiddate, state.tnCorporateCollateralfactor, ref vXmlFileName, state.tnPickupltp, state.tdMarketdate);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.derpossummary(out vXmlFileName, state.tnDatasessionid, state.tcExchangecode, state.tcBooktypecode, state.tnVallan, state.tdTransactiondate, state.tcDbfalias, state.tnAngleselection, state.tcBackend, state.tnOnlyfofa, state.tdFinancedate, state.tnExcludebillspan, state.tlFamily, state.tnOnlyviolation, state.tnViolationamount, state.tcOrderdataby, state.tnIgnoresubbroker, state.tnClienttrades, state.tnFoStocks, state.tnMarginstock, state.tcSettlementfilter, state.tnIlliquidpickup, state.tdIlliquiddate, state.tnCorporateCollateralfactor, state.tnPickupltp, state.tdMarketdate);
@@ -36,7 +38,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             Model.clsZipFile result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.getDpDetails(state.tcMainString, state.tcOutputFileName, state.tnNoOfCopies, state.tcCompnayName, state.tcAction);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.getDpDetails(state.tcMainString, state.tcOutputFileName, state.tnNoOfCopies, state.tcCompnayName, state.tcAction);
@@ -60,7 +65,9 @@ namespace FenraTo.ReportDataProxy {
             Model.clsZipFile result = null;
             string CsvFileName = string.Empty;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    result = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj).Spaninterestcalculation(state.tcfirmnumber, state.tdStartdate, state.tdEnddate, state.tnCreditInterest, state.tnExcludefo, state.tnSetoff, state.tcExchangecode, state.tnIncludemargin, state.tnChargeabove, state.tnAngleSelection, state.Options, state.tcClientCode, ref CsvFileName, state.tcCgstoffsetaccount, state.tcSgstoffsetaccount, state.tcIgstoffsetaccount, state.tcUgstoffsetaccount, state.tnApplygst, state.tcServicestate);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.Spaninterestcalculation(out CsvFileName, state.tcfirmnumber, state.tdStartdate, state.tdEnddate, state.tnCreditInterest, state.tnExcludefo, state.tnSetoff, state.tcExchangecode, state.tnIncludemargin, state.tnChargeabove, state.tnAngleSelection, state.Options, state.tcClientCode, state.tcCgstoffsetaccount, state.tcSgstoffsetaccount, state.tcIgstoffsetaccount, state.tcUgstoffsetaccount, state.tnApplygst, state.tcServicestate);
@@ -84,7 +91,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             Model.clsZipFile result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.SpaninterestcalculationCSV(state.CsvFileName);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.SpaninterestcalculationCSV(state.CsvFileName);
@@ -107,7 +117,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             string result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.GetUltimateReportName(state.objUltimateStatus);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.GetUltimateReportName(state.objUltimateStatus);
@@ -130,7 +143,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             string result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.ExportUltimateRpt(state.objUltimate);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.ExportUltimateRpt(state.objUltimate);
@@ -153,7 +169,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             string result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.GetGlobalDelSharesReportName(state.objUltimateStatus,"");
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.GetGlobalDelSharesReportName(state.objUltimateStatus);
@@ -176,7 +195,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             string result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.GetGlobalDelSharesRpt(state.objGlobal,"");
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.GetGlobalDelSharesRpt(state.objGlobal);
@@ -199,7 +221,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             Model.clsZipFile result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.GetNormalDepository(state.tnLastserialno, state.tcSlipbookxmlfile, state.tcDpid, state.tcDepository, state.tnOptionselected, state.tcExchangecode, state.tdExecutiondate, state.tnEntireserialno, state.tnStartserial, state.tnEndserial, state.tcParentbroker, state.tcOperation, state.tnReinitialize, state.tnClubisin, state.tcOrderby, state.OptionType);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.GetNormalDepository(state.tnLastserialno, state.tcSlipbookxmlfile, state.tcDpid, state.tcDepository, state.tnOptionselected, state.tcExchangecode, state.tdExecutiondate, state.tnEntireserialno, state.tnStartserial, state.tnEndserial, state.tcParentbroker, state.tcOperation, state.tnReinitialize, state.tnClubisin, state.tcOrderby, state.OptionType);
@@ -222,7 +247,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             System.Collections.Generic.List<Model.clsZipFile> result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.GetNormalDepositoryDosFile(state.listFileName, state.DPName, state.DpCode, state.ExecutionDate, state.TextFileName, state.NoCopies, state.SelectedInput, state.Address, state.OptionName);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.GetNormalDepositoryDosFile(state.listFileName, state.DPName, state.DpCode, state.ExecutionDate, state.TextFileName, state.NoCopies, state.SelectedInput, state.Address, state.OptionName);
@@ -245,7 +273,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             Model.clsZipFile result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.GetPoolToPrincipal(state.tnLastserialno, state.tcSlipbookxmlfile, state.tcDpid, state.tcDepository, state.tnOptionselected, state.tcExchangecode, state.tdExecutiondate, state.tnEntireserialno, state.tnStartserial, state.tnEndserial, state.tcParentbroker, state.tcOperation, state.tnReinitialize, state.tnClubisin, state.tcOrderby, state.OptionType);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.GetPoolToPrincipal(state.tnLastserialno, state.tcSlipbookxmlfile, state.tcDpid, state.tcDepository, state.tnOptionselected, state.tcExchangecode, state.tdExecutiondate, state.tnEntireserialno, state.tnStartserial, state.tnEndserial, state.tcParentbroker, state.tcOperation, state.tnReinitialize, state.tnClubisin, state.tcOrderby, state.OptionType);
@@ -268,7 +299,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             Model.clsZipFile result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.GetPoolToPrincipalDosFile(state.listFileName, state.DPName, state.DpCode, state.ExecutionDate, state.TextFileName, state.NoCopies, state.SelectedInput, state.Address, state.tcExchange);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.GetPoolToPrincipalDosFile(state.listFileName, state.DPName, state.DpCode, state.ExecutionDate, state.TextFileName, state.NoCopies, state.SelectedInput, state.Address, state.tcExchange);
@@ -291,7 +325,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             Model.clsZipFile result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.GetActualTransfer(state.tnLastserialno, state.tcSlipbookxmlfile, state.tcDpid, state.tcDepository, state.tnOptionselected, state.tcExchangecode, state.tdExecutiondate, state.tnEntireserialno, state.tnStartserial, state.tnEndserial, state.tcParentbroker, state.tcOperation, state.tnReinitialize, state.tnClubisin, state.tcOrderby);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.GetActualTransfer(state.tnLastserialno, state.tcSlipbookxmlfile, state.tcDpid, state.tcDepository, state.tnOptionselected, state.tcExchangecode, state.tdExecutiondate, state.tnEntireserialno, state.tnStartserial, state.tnEndserial, state.tcParentbroker, state.tcOperation, state.tnReinitialize, state.tnClubisin, state.tcOrderby);
@@ -314,7 +351,10 @@ namespace FenraTo.ReportDataProxy {
             System.Exception exception = null;
             Model.clsZipFile result = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.GetActualTransferDosFile(state.listFileName, state.DPName, state.DpCode, state.ExecutionDate, state.TextFileName, state.NoCopies, state.SelectedInput, state.Address);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.GetActualTransferDosFile(state.listFileName, state.DPName, state.DpCode, state.ExecutionDate, state.TextFileName, state.NoCopies, state.SelectedInput, state.Address);
@@ -338,7 +378,10 @@ namespace FenraTo.ReportDataProxy {
             Model.clsZipFile result = null;
             string tcXMLFileName = string.Empty;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.GetPoaToNbfcInstruction(state.tcDpid, state.tcDepository, state.tdExecutiondate, state.tnEntireserialno, state.tnStartserial, state.tnEndserial, state.tcTransfertype, state.tcInstructiontype, state.tcExchangecode, state.tlInterdepository, state.tcOperation, state.OptionType, state.tnReinitialize, ref tcXMLFileName);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.GetPoaToNbfcInstruction(out tcXMLFileName, state.tcDpid, state.tcDepository, state.tdExecutiondate, state.tnEntireserialno, state.tnStartserial, state.tnEndserial, state.tcTransfertype, state.tcInstructiontype, state.tcExchangecode, state.tlInterdepository, state.tcOperation, state.OptionType, state.tnReinitialize);
@@ -363,7 +406,10 @@ namespace FenraTo.ReportDataProxy {
             System.Collections.Generic.List<Model.clsZipFile> result = null;
             string p_OutputType = string.Empty;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    result = proxys.BentoclientInstructionadd(state.tcSlipbookxmlfile, state.tcInstructionxmlfile, state.tcDpid, state.tcDepository, state.tcExchangecode, state.tdExecutiondate, state.tlInterdepository, state.tcParentbroker, state.tcOperation, state.tnReinitialize, state.tnClubisin, state.tcOrderby, state.tnEntireserial, state.tnStartserialnumber, state.tnEndserialnumber, state.tnFileType, state.OptionType, state.tcClientName, state.tnExtraLine, state.tnDpname, ref p_OutputType);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     result = proxy.BentoclientInstructionadd(out p_OutputType, state.tcSlipbookxmlfile, state.tcInstructionxmlfile, state.tcDpid, state.tcDepository, state.tcExchangecode, state.tdExecutiondate, state.tlInterdepository, state.tcParentbroker, state.tcOperation, state.tnReinitialize, state.tnClubisin, state.tcOrderby, state.tnEntireserial, state.tnStartserialnumber, state.tnEndserialnumber, state.tnFileType, state.OptionType, state.tcClientName, state.tnExtraLine, state.tnDpname);
@@ -394,7 +440,10 @@ namespace FenraTo.ReportDataProxy {
             GetIndividualDpRptState state = (GetIndividualDpRptState) (CsvEnc);
             System.Exception exception = null;
             try {
-                if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (client.TwoTier) {
+                    SolvoRa.Report.ReportService.MyService proxys = new SolvoRa.Report.ReportService.MyService(client.CurrentUserObj);
+                    proxys.getIndividualDpRpt(state.tcMainstring, state.tcfilename, state.tncopies, state.tnFileType, state.tcStartCode, state.tcEndCode);
+                }
                 else {
                     MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
                     proxy.getIndividualDpRpt(state.tcMainstring, state.tcfilename, state.tncopies, state.tnFileType, state.tcStartCode, state.tcEndCode);

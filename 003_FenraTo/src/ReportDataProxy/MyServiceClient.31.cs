@@ -32,7 +32,14 @@ namespace FenraTo.ReportDataProxy
                     // process. Otherwise the request goes through a WCF proxy. Both branches must
                     // fill the same locals so the event below does not depend on which path ran.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The in-process service takes the output type as a trailing ref
+                        // parameter, while the proxy takes it as a leading out parameter. Keep the
+                        // argument order in each branch matched to its own signature when adding
+                        // parameters.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
+                            .GetDosCommodityTurnOver(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, ref p_OutputType);
+                    }
                     else
                     {
                         // A fresh proxy is created per request rather than reusing this instance.
@@ -82,7 +89,10 @@ namespace FenraTo.ReportDataProxy
                     // comes last in the in-process call and the out parameter comes first in the
                     // proxy call.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
+                            .GetDosCommoditySpecific(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, ref p_OutputType);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -120,7 +130,12 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The in-process call takes tcXMLFileName as a trailing ref parameter. The
+                        // proxy call below takes it as a leading out parameter, with the other
+                        // arguments in the same order.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getSchedule(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, ref tcXMLFileName);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -156,7 +171,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getBalanceSheet(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, PreFinancialYear, ref tcXMLFileName);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -190,7 +207,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getProfitloss(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, PreFinancialYear, ref tcXMLFileName);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -225,7 +244,13 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The argument order differs from getProfitloss: tcOptionType sits between
+                        // tnDatasessionid and tcMainstring. Check positions carefully, because
+                        // most neighbouring parameters are strings and a swap would still compile.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
+                            .getDosProfitloss(tnAngleselection, tnDatasessionid, tcOptionType, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, tcfilename, tncopies, tnFileType, PreFinancialYear, ref p_OutputType);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -262,7 +287,12 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Both outputs are trailing ref parameters in the in-process call. In the
+                        // proxy call they are leading out parameters, in the same relative order:
+                        // file name, then zip.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getUpFrontMargin(tnAngleSelection, tdStartdate, tdEnddate, tnStockTimes, tcExchangeFilter, tcClientFilter, tcStartClientCode, tcEndClientCode, tcStartClientName, tcEndClientName, ref tcXMLFileName, ref _loclsZipFile);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -298,7 +328,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getCourierRegister(tnAngleSelection, tdStartdate, tdEnddate, tnEntireClient, tcClientFilter, tnEntireBranch, tcBranchFilter, tnEntireRegion, tcRegionFilter, tnEntireZone, tcZoneFilter, ref tcXMLFileName);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -332,7 +364,10 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
+                            .getDosCourierRegister(tnAngleSelection, tdStartdate, tdEnddate, tnEntireClient, tcClientFilter, tnEntireBranch, tcBranchFilter, tnEntireRegion, tcRegionFilter, tnEntireZone, tcZoneFilter, tcfilename, tncopies, tnFileType, tcOptionType, ref p_OutputType);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -366,7 +401,10 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
+                            .getDosUpFrontMargin(tnAngleSelection, tdStartdate, tdEnddate, tnStockTimes, tcExchangeFilter, tcClientFilter, tcStartClientCode, tcEndClientCode, tcStartClientName, tcEndClientName, tcfilename, tncopies, tnFileType, tcOptionType, ref p_OutputType);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -400,7 +438,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getVoucherdetails(tnAngleselection, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tnEntirevoucher, tcStartvoucherno, tcEndvoucherno, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndClientName, PreFinancialYear, ref tcXMLFileName);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -434,7 +474,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getHighLowChequeDtls(tcCashbankcode, tdStartdate, tdEnddate, tnAngleselection, tcMainString, tcSubString, tnEntireVouchernos, tcStartVouchernumber, tcEndvouchernumber, ref tcXMLFileName);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();
@@ -469,7 +511,12 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // tlPageSkip and tnPageLenth are passed in the same position in both
+                        // branches, between tnFileType and PreFinancialYear.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj)
+                            .getDosJournalVoucherDetails(tnAngleselection, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tnEntirevoucher, tcStartvoucherno, tcEndvoucherno, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndClientName, tcfilename, tncopies, tnFileType, tlPageSkip, tnPageLenth, PreFinancialYear, ref p_OutputType);
+                    }
                     else
                     {
                         MyServiceClient wscal = ServiceFactory.CreateMyReportsClient();

@@ -23,7 +23,11 @@ namespace FenraTo.ReportDataProxy {
                 completion.tcXMLFileName = string.Empty;
                 try {
                     // Begin Service Method "getJournalVoucher"
-                    if (avcm.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (avcm.TwoTier) {
+                        // The in-process method takes the file name as a ref parameter in the
+                        // sixth position, so the empty default set above is what it receives.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(avcm.CurrentUserObj).getJournalVoucher(tnAngleSelection, tcMainString, tcSubString, tdStartdate, tdEnddate, ref completion.tcXMLFileName, tcFiltercriteria);
+                    }
                     else {
                         // A fresh remote client is built for every request.
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -100,7 +104,11 @@ namespace FenraTo.ReportDataProxy {
                 completion.p_OutputType = string.Empty;
                 try {
                     // Begin Service Method "getDosJournalVoucher"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // In-process the output type is a ref argument near the end. Remote, it is
+                        // the first out argument.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getDosJournalVoucher(tnAngleSelection, tcMainString, tcSubString, tdStartdate, tdEnddate, tcfilename, tncopies, tnFileType, ref completion.p_OutputType, tcFiltercriteria);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getDosJournalVoucher(out completion.p_OutputType, tnAngleSelection, tcMainString, tcSubString, tdStartdate, tdEnddate, tcfilename, tncopies, tnFileType, tcFiltercriteria);
@@ -152,7 +160,11 @@ namespace FenraTo.ReportDataProxy {
                 completion.mResult = null;
                 try {
                     // Begin Service Method "getForm10dbDatFiles"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // Both paths take identical argument lists, since no output parameter has
+                        // to be placed first.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getForm10dbDatFiles(angleselection, sortorder, ReportLocation, digitalprovider, Enddate, tcExchangeOperation, DigitalFileName);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getForm10dbDatFiles(angleselection, sortorder, ReportLocation, digitalprovider, Enddate, tcExchangeOperation, DigitalFileName);
@@ -219,7 +231,11 @@ namespace FenraTo.ReportDataProxy {
                 completion.tcXMLFileName = string.Empty;
                 try {
                     // Begin Service Method "getSTTClientList"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The ref file name sits between tnIgnoreconfirm and the Fo dates here.
+                        // Remote, it moves to the front as an out argument.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getSTTClientList(tnAngleSelection, tnClientAngleSelection, tnSortingOrder, tcClientfilter, tcSubstring, tnEntireexchange, tcExchcode, tnEntireBooktype, tcBooktypecode, tnStartVallan, tnEndVallan, tdStartdate, tdEnddate, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcExchangeOperation, tnIgnoreconfirm, ref completion.tcXMLFileName, tdFoStartdate, tdFoenddate);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getSTTClientList(out completion.tcXMLFileName, tnAngleSelection, tnClientAngleSelection, tnSortingOrder, tcClientfilter, tcSubstring, tnEntireexchange, tcExchcode, tnEntireBooktype, tcBooktypecode, tnStartVallan, tnEndVallan, tdStartdate, tdEnddate, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcExchangeOperation, tnIgnoreconfirm, tdFoStartdate, tdFoenddate);
@@ -290,7 +306,11 @@ namespace FenraTo.ReportDataProxy {
                 completion.tcMemberCode = string.Empty;
                 try {
                     // Begin Service Method "getSttcalculation"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The in-process method takes the file name, then the member code, as ref
+                        // arguments after tcCSVName.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getSttcalculation(tnAngleSelection, tnClientAngleSelection, tnSortingOrder, tcUDSManualClFilter, tcClientfilter, tcSubstring, tnEntireexchange, tcExchcode, tnEntireBooktype, tcBooktypecode, tnStartVallan, tnEndVallan, tdStartdate, tdEnddate, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcExchangeOperation, tnIgnoreconfirm, tcCSVName, ref completion.tcFileName, ref completion.tcMemberCode, tdFoStartdate, tdFoenddate);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         // The remote method takes the same two values as the leading out
@@ -366,7 +386,11 @@ namespace FenraTo.ReportDataProxy {
                 completion.tcMemberCode = string.Empty;
                 try {
                     // Begin Service Method "GetDosSTTAnnexurePrintOut"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // In-process, the two ref outputs come before tnIgnoreconfirm. Remote,
+                        // they lead the argument list. Keep the two lists aligned when editing.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetDosSTTAnnexurePrintOut(tnAngleSelection, tnClientAngleSelection, tnSortingOrder, tcUDSManualClFilter, tcClientfilter, tcSubstring, tnEntireexchange, tcExchcode, tnEntireBooktype, tcBooktypecode, tnStartVallan, tnEndVallan, tdStartdate, tdEnddate, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcfilename, tncopies, tnFileType, tcSegment, tcExchangeOperation, ref completion.p_OutputType, ref completion.tcMemberCode, tnIgnoreconfirm, tdFoStartdate, tdFoenddate);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetDosSTTAnnexurePrintOut(out completion.p_OutputType, out completion.tcMemberCode, tnAngleSelection, tnClientAngleSelection, tnSortingOrder, tcUDSManualClFilter, tcClientfilter, tcSubstring, tnEntireexchange, tcExchcode, tnEntireBooktype, tcBooktypecode, tnStartVallan, tnEndVallan, tdStartdate, tdEnddate, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcfilename, tncopies, tnFileType, tcSegment, tcExchangeOperation, tnIgnoreconfirm, tdFoStartdate, tdFoenddate);
@@ -416,7 +440,9 @@ namespace FenraTo.ReportDataProxy {
                 completion.p_OutputType = null;
                 try {
                     // Begin Service Method "GetFinanceDematReport"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetFinanceDematReport(objFinanceFilterCriteria, objFinanceGridCriteria, ref completion.p_OutputType);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetFinanceDematReport(out completion.p_OutputType, objFinanceFilterCriteria, objFinanceGridCriteria);
@@ -474,7 +500,11 @@ namespace FenraTo.ReportDataProxy {
                 completion.p_OutputType = string.Empty;
                 try {
                     // Begin Service Method "GetDosExchangeObligation"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The ref output type is the last in-process argument and the first remote
+                        // one.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetDosExchangeObligation(loExchange, loSegmentPermitted, loExchangeOperation, tdStartDate, tdEndDate, tcfilename, tncopies, tnFileType, tnIncludeCustodian, loWapOperation, ref completion.p_OutputType);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetDosExchangeObligation(out completion.p_OutputType, loExchange, loSegmentPermitted, loExchangeOperation, tdStartDate, tdEndDate, tcfilename, tncopies, tnFileType, tnIncludeCustodian, loWapOperation);
@@ -525,7 +555,11 @@ namespace FenraTo.ReportDataProxy {
                 completion.p_OutputType = string.Empty;
                 try {
                     // Begin Service Method "GetDosNormalBrokerage"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The in-process ref output type comes last. Remote, it comes first as an
+                        // out argument.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetDosNormalBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType, ref completion.p_OutputType);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetDosNormalBrokerage(out completion.p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType);
@@ -587,7 +621,11 @@ namespace FenraTo.ReportDataProxy {
                 completion.p_OutputType = string.Empty;
                 try {
                     // Begin Service Method "GetMarginDosDeclaration"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // Nineteen inputs precede the ref output type. Swapping two adjacent int
+                        // flags still compiles, so compare the order carefully against both paths.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetMarginDosDeclaration(tcDatasetFilenm, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tdTransactionDate, tnCustomFormat, tnHairCutApply, tnPOA_Value, tnPPOA_Value, tnExposureMargin_Value, tnMasterAsAddition, tcOutputFormat, tnSortingOrder, tcSpecialMessage, tnLatestCircular, ref completion.p_OutputType);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         // The remote call repeats the same input order after the leading out
@@ -637,7 +675,9 @@ namespace FenraTo.ReportDataProxy {
                 completion.p_OutputType = string.Empty;
                 try {
                     // Begin Service Method "GetDosFamilyMaster"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetDosFamilyMaster(lcMainString, tcfilename, tncopies, tnFileType, tcFirmname, ref completion.p_OutputType);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetDosFamilyMaster(out completion.p_OutputType, lcMainString, tcfilename, tncopies, tnFileType, tcFirmname);
@@ -687,7 +727,9 @@ namespace FenraTo.ReportDataProxy {
                 completion.p_OutputType = string.Empty;
                 try {
                     // Begin Service Method "GetDosSubFamilyMaster"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetDosSubFamilyMaster(lcMainString, lcSubString, tcfilename, tncopies, tnFileType, tcFirmname, ref completion.p_OutputType);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetDosSubFamilyMaster(out completion.p_OutputType, lcMainString, lcSubString, tcfilename, tncopies, tnFileType, tcFirmname);
@@ -735,7 +777,9 @@ namespace FenraTo.ReportDataProxy {
                 completion.p_OutputType = string.Empty;
                 try {
                     // Begin Service Method "GetDosSetupAccountsMaster"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetDosSetupAccountsMaster(lcMainString, tcfilename, tncopies, tnFileType, tcFirmname, ref completion.p_OutputType);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetDosSetupAccountsMaster(out completion.p_OutputType, lcMainString, tcfilename, tncopies, tnFileType, tcFirmname);
@@ -786,7 +830,9 @@ namespace FenraTo.ReportDataProxy {
                 completion.p_OutputType = string.Empty;
                 try {
                     // Begin Service Method "GetDosDeliveryBrokerage"
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetDosDeliveryBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType, ref completion.p_OutputType);
+                    }
                     else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetDosDeliveryBrokerage(out completion.p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType);

@@ -30,7 +30,12 @@ namespace FenraTo.ReportDataProxy {
                     // the request goes through a fresh remote client from ServiceFactory. Both
                     // paths must yield the same zip result and output type, because the event args
                     // do not record which path ran.
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        // The local service takes the out parameter last. The generated remote
+                        // proxy below takes it first. Keep each argument list in its own order
+                        // when adding parameters.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosBrokerageSharing(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, out p_OutputType);
+                    } else {
                         // A new client is created for every request. No client is shared between
                         // concurrent work items.
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
@@ -69,7 +74,11 @@ namespace FenraTo.ReportDataProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = String.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        // The out parameter comes last for the local service and first for the
+                        // remote proxy below.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosDealerMaster(lcMainString, tcfilename, tncopies, tnFileType, tcFirmname, out p_OutputType);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         mResult = client.GetDosDealerMaster(out p_OutputType, lcMainString, tcfilename, tncopies, tnFileType, tcFirmname);
                     }
@@ -95,7 +104,11 @@ namespace FenraTo.ReportDataProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = String.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        // The range arguments go in start-then-end pairs (codes, then names).
+                        // Swapping a pair still compiles because all are strings.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosCashCompanyMaster(lcMainString, tcfilename, tncopies, tnFileType, tcFirmname, tcOrderBy, lcStartCode, lcEndCode, lcStartName, lcEndName, out p_OutputType);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         mResult = client.GetDosCashCompanyMaster(out p_OutputType, lcMainString, tcfilename, tncopies, tnFileType, tcFirmname, tcOrderBy, lcStartCode, lcEndCode, lcStartName, lcEndName);
                     }
@@ -121,7 +134,10 @@ namespace FenraTo.ReportDataProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = String.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        // Local path, with out last.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosTerminalBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, out p_OutputType);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         // Remote path, with out first.
                         mResult = client.GetDosTerminalBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode);
@@ -146,7 +162,9 @@ namespace FenraTo.ReportDataProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = String.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosCarryForwardBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, out p_OutputType);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         mResult = client.GetDosCarryForwardBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode);
                     }
@@ -173,7 +191,11 @@ namespace FenraTo.ReportDataProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = String.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        // Both paths must receive tcOptionType in the same relative position after
+                        // the code range.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosTurnOverBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType, out p_OutputType);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         mResult = client.GetDosTurnOverBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType);
                     }
@@ -196,7 +218,9 @@ namespace FenraTo.ReportDataProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = String.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosClientScripBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, out p_OutputType);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         mResult = client.GetDosClientScripBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode);
                     }
@@ -219,7 +243,9 @@ namespace FenraTo.ReportDataProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = String.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosOptionWriterBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, out p_OutputType);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         mResult = client.GetDosOptionWriterBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode);
                     }
@@ -242,7 +268,9 @@ namespace FenraTo.ReportDataProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = String.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosConsolidatedScripBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, out p_OutputType);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         mResult = client.GetDosConsolidatedScripBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode);
                     }
@@ -268,7 +296,13 @@ namespace FenraTo.ReportDataProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = String.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        // On the local path the out parameter is not last. It sits between
+                        // PreFinancialYear and tnApprovedscrips. The remote proxy below puts it
+                        // first. Check both lists against their targets after any signature
+                        // change.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosClientControl(tdStartdate, tdEnddate, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorefirmnumber, tnIgnoresubbroker, tdSpandate, tnApplycredit, tnIncludebenbalance, tdPoadate, tcFirmfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirstExch, tcSecondExch, tcThirdExch, tcFourthExch, tnOrderBy, tnAscending, tcFilterBy, tcfilename, tncopies, tnFileType, tcFirmname, tcFamilyfilter, tcSubgroupfilter, tcTeamleaderfilter, tcIntroducerfilter, tcRelmanagerfilter, tcDealerfilter, tdMarketdate, tnUptodate, PreFinancialYear, out p_OutputType, tnApprovedscrips);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         // Remote order: out first, then every input in declaration order, ending
                         // with tnApprovedscrips.
@@ -297,7 +331,11 @@ namespace FenraTo.ReportDataProxy {
                 // No output type variable exists here, so handlers must not expect a second result
                 // slot.
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        // Both paths take the same argument list in the same order. No out
+                        // parameter is involved.
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetTurnover(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tcFirmFilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchFilter, tcDbfalias, tcTransactiontype, OptType, tcSorting, tcProductFilter, tnEntireProduct, tnIncludeotherincome, tnTopXnumber, tnMethodtype, tcClientcode);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         mResult = client.GetTurnover(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tcFirmFilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchFilter, tcDbfalias, tcTransactiontype, OptType, tcSorting, tcProductFilter, tnEntireProduct, tnIncludeotherincome, tnTopXnumber, tnMethodtype, tcClientcode);
                     }
@@ -323,7 +361,9 @@ namespace FenraTo.ReportDataProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getCrossmonth(tnEntireDate, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tnPreviousyear, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tcProductFilter, tnInclstkprice, tcSorting, OptType);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         // The remote argument list mirrors the local one exactly. Keep them in
                         // step when parameters change.
@@ -351,7 +391,9 @@ namespace FenraTo.ReportDataProxy {
                 // The try covers both service paths. Only the posting to the dispatcher lies
                 // outside it.
                 try { 
-                if(this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                if(this.TwoTier) {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getExtraLevies(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tnEntireproduct, tnProductcode);
+                    } else {
                         MyServiceClient client = ServiceFactory.CreateMyReportsClient();
                         mResult = client.getExtraLevies(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tnEntireproduct, tnProductcode);
                     }

@@ -90,7 +90,12 @@ namespace FenraTo.ReportDataProxy {
                     // When TwoTier is set, the service class is created and called in-process with
                     // the current user object. Otherwise the call goes over a channel. Both paths
                     // must send the same values so either mode gives the same report.
-                    if (this.avgq.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avgq.TwoTier) {
+                        // The in-process signature puts tblInstruction after tnIgnoreSpanclient
+                        // and tcNseXmlfile before tnUccInstruction. Keep that order in step with
+                        // the service class when adding parameters.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avgq.CurrentUserObj).GetBeneficiaryToClient(this.tnDatasessionid, this.tcCashsettlementfilter, this.tcPhysicalsettlementfilter, this.tcDematsettlementfilter, this.tdHoldingupto, this.tcDpid, this.tnProductpickup, this.tnNotionalentries, this.tcDepository, this.tcFilepath, this.tdTransactiondate, this.tcTransfercritieria, this.tcBackend, this.tdExecutiondate, this.ClientCategory, this.tnIgnoreSpanclient, out completion.tblInstruction, this.tnOfferforbuy, this.tcScripcode, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tnIgnorePledgeqty, this.tdPledgedate, this.tnCusaaccount, out completion.tcNseXmlfile, this.tnUccInstruction);
+                    }
                     else {
                         MyServiceClient Channel;
                         // A new channel client is created for each call, so concurrent requests do
@@ -214,7 +219,11 @@ namespace FenraTo.ReportDataProxy {
                 // before using it.
                 completion.mResult = null;
                 try {
-                    if (this.avgu.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avgu.TwoTier) {
+                        // This call and the channel call below take the same parameter order here.
+                        // Change both together.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avgu.CurrentUserObj).getBenToPoolDosFile(this.cOutputFileName, this.BenToPoolFile, this.tnNoOfCopies, this.tcCompnayName, this.tcAction, this.vuserState, this.ListFileName, this.tnDatasessionid, this.tcCashsettlementfilter, this.tcPhysicalsettlementfilter, this.tcDematsettlementfilter, this.tdHoldingupto, this.tcDpid, this.tnProductpickup, this.tnNotionalentries, this.tcDepository, this.tcFilepath, this.tdTransactiondate, this.tcTransfercritieria, this.tcBackend, this.tdExecutiondate, this.ClientCategory);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -316,7 +325,11 @@ namespace FenraTo.ReportDataProxy {
                 // parameter is assigned.
                 completion.WarningMsg = string.Empty;
                 try {
-                    if (this.avgy.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avgy.TwoTier) {
+                        // In-process, WarningMsg comes after tnCusaaccount. Over the channel it is
+                        // the first argument.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avgy.CurrentUserObj).GetBenToPoolExport(this.ListFileName, this.BentopoolFile, this.SerialMaxEntries, this.tcCertificatesubject, this.tcDpcode, this.tnDirectexport, this.tndatasessionid, this.tdExecutiondate, this.tcOperation, this.tcTransfercriteria, this.tnEdpmversion, this.tnSpeedeexport, this.tnPrefixformat, this.tcTransferreasoncode, this.tctransfer, this.tnPhysicaltransfer, this.tnOfferforbuy, this.tnCusaaccount, out completion.WarningMsg, this.tcNseXmlfile, this.tnEasiformat, this.tnUccFormat, this.tnBlockwithearlypayin);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -391,7 +404,10 @@ namespace FenraTo.ReportDataProxy {
                 // The result is a string here, and it stays null on failure.
                 completion.mResult = null;
                 try {
-                    if (this.avhc.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avhc.TwoTier) {
+                        // The in-process and channel calls share the same parameter order.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avhc.CurrentUserObj).bentopoolnotional(this.tcFilename, this.tnNotionalentries, this.tcBentopoolxmlfile, this.tcInstruction, this.tdTransactiondate, this.tcBackend, this.tdExecutiondate, this.tcDepository, this.tcTransfercritieria, this.tcBentopoolsettlementfilter);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -459,7 +475,11 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.avhg.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avhg.TwoTier) {
+                        // The in-process and channel paths share one argument order. Keep them in
+                        // step.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avhg.CurrentUserObj).GetDeliveryPositinDet(this.tcSlipbookxmlfile, this.tcDpid, this.tcDepository, this.tdExecutiondate, this.tcCashsettlementfilter, this.tcExcashsettlementfilter, this.tcOrderby, this.tcInstructiontype, this.tnProductBreakup, this.tdTransDate);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -533,7 +553,10 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.avhk.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avhk.TwoTier) {
+                        // Same argument order on both paths.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avhk.CurrentUserObj).getDelPosDosFile(this.cOutputFileName, this.tnNoOfCopies, this.ListFileName, this.tcAction, this.vuserState, this.DpName, this.tdExecutiondate, this.tdTransactiondate, this.DpID, this.Depository, this.Address, this.lnExtraBlankLine, this.tcInstructionType);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -592,7 +615,10 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.avho.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avho.TwoTier) {
+                        // Same argument order on both paths.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avho.CurrentUserObj).DosDelBrokChkFileCreation(this.cZipFileName, this.calledFor, this.tnCopies, this.CompName, this.tcOutputFilename, this.tcTransactionDate);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -642,7 +668,9 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.avhs.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avhs.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avhs.CurrentUserObj).getDeliverybrokeragecheck(this.tcSettlementfilter);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -703,7 +731,11 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.avhw.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avhw.TwoTier) {
+                        // The out value is written straight into the request object, not into the
+                        // completion. On failure it keeps whatever the request held before.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avhw.CurrentUserObj).Liquidationletter(this.tnAngleselection, this.tnTampleteField, this.tcMainstring, this.tcSubstring, out this.p_Error);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -767,7 +799,10 @@ namespace FenraTo.ReportDataProxy {
                 // name.
                 completion.tcXMLFileName = string.Empty;
                 try {
-                    if (this.avia.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avia.TwoTier) {
+                        // In-process, the out file name is the last argument.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avia.CurrentUserObj).Liquidationletter_WPF(this.tnAngleselection, this.tnTampleteField, this.tcMainstring, this.tcSubstring, out completion.tcXMLFileName);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -818,7 +853,9 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.avie.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avie.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avie.CurrentUserObj).GetLiqLayoutDetail();
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -868,7 +905,9 @@ namespace FenraTo.ReportDataProxy {
                 // Preset to an empty string so that the handler gets it even if the call throws.
                 completion.tcFileName = string.Empty;
                 try {
-                    if (this.avii.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avii.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avii.CurrentUserObj).GetLiqLayoutDetail_WPF(out completion.tcFileName);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -922,7 +961,11 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.avim.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.avim.TwoTier) {
+                        // The out value lands in the request's pResult field. Only mResult is
+                        // placed in the event args.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.avim.CurrentUserObj).SendLiquidationLetterMail(this.reportTypeName, out this.pResult);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -1019,7 +1062,10 @@ namespace FenraTo.ReportDataProxy {
                 // file name.
                 completion.lcXmlFile = string.Empty;
                 try {
-                    if (this.aviq.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.aviq.TwoTier) {
+                        // In-process, lcXmlFile comes after tcOptionname.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.aviq.CurrentUserObj).GetExContractprint(this._ListContract, this.tdTrandate, this.tnInstrateupdate, this.tcOutput, this.tnIgnoresubbroker, this.tnIgnoreeconfirm, this.tnIgnoreFamily, this.tcScripfilter, this.tnPrintbouncedcontract, this.tcClientfilter, this.tnOnlyfailures, this.tnSortorder, this.tnNewFormat, this.tnUseStrikeprice, this.tcOptionname, out completion.lcXmlFile, this.tblasttradedt, this.GetExContract, this.tnNoofCopies, this.tnGSTContract, this.tcBuysellindicator, this.tnEnableclearcorp, this.tnentireproduct, this.tnproductcode);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
@@ -1083,7 +1129,10 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.aviu.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.aviu.TwoTier) {
+                        // Same argument order on both paths.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(this.aviu.CurrentUserObj).GetCashEquivalents(this.tdAngleSelection, this.tcCollateralstatus, this.EntireDates, this.StartDate, this.EndDate);
+                    }
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();

@@ -28,7 +28,7 @@ namespace FenraTo.ReportDataProxy {
                     // CurrentUserObj and no remote call is made. Otherwise a fresh client is
                     // created for every request.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getCollateralRegisterPrint(_Param);
                     else
                     {
                          var client = ServiceFactory.CreateMyReportsClient();
@@ -81,7 +81,7 @@ namespace FenraTo.ReportDataProxy {
                     // The argument order differs between the two paths, so keep both in step when
                     // parameters change.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosOpbalMaster(ccboExch, ccboBranch, tcfilename, tncopies, tnFileType, nchkentExch, nchkentBranch, tcFirmname, ref p_OutputType);
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();
@@ -132,7 +132,7 @@ namespace FenraTo.ReportDataProxy {
                     // list, after tcRegionfilter. Remotely it is the leading out argument.
                     // Parameter order is the only thing tying the two calls to the same report.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } 
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getcashbankdetails(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, ref p_OutputType, p_XmlFileName, lcDosFileName, tnCopies, ctxtFileName, tncopgReportoutput, tcPreFinYear); 
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();
@@ -180,7 +180,7 @@ namespace FenraTo.ReportDataProxy {
                     // The in-process call takes the output type as a trailing ref argument. The
                     // remote call takes it as the leading out argument.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosNarrMast(tcfilename, tncopies, tnFileType, tcFirmname, ref p_OutputType);
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();
@@ -224,7 +224,7 @@ namespace FenraTo.ReportDataProxy {
                 {
                     // Both paths take the same arguments in the same order, with no extra outputs.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getBrokerage(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcTransactiontype, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, lcFirmFilter, tnEntireproduct, tcProductfilter, lcReportOutput, OptionType, tcStartclientname, tcEndclientname);
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();
@@ -265,7 +265,7 @@ namespace FenraTo.ReportDataProxy {
                 {
                     // The in-process and remote calls share an identical argument list.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getNbfcExpo(tnDatasessionid, tdStartdate, tdEnddate, tdMarketdate, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcMainstring, tcSubstring);
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();
@@ -308,7 +308,7 @@ namespace FenraTo.ReportDataProxy {
                     // Both paths pass the filter object, the list parameter and the output
                     // selector unchanged.
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetCashSegmentReport(objCashSegmentFilterCriteria, _listParam, tnReportOutput);
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();
@@ -350,7 +350,7 @@ namespace FenraTo.ReportDataProxy {
                     // The in-process call gets one extra trailing argument, the literal 1, which
                     // the remote call does not take. Every other argument matches in order.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getCashSegmentDetails(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, EntireClients, tnReportOutput, IncludeCharges, tnExcludeOptionsbf, 1);
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();
@@ -390,7 +390,7 @@ namespace FenraTo.ReportDataProxy {
                     // As with getCashSegmentDetails, only the in-process call receives a trailing
                     // literal 1.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).ExportNetPositionRpt(objGlobalReport, _listParam, tnReportOutput, IncludeCharges, tnExcludeOptionsbf, 1);
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();
@@ -430,7 +430,7 @@ namespace FenraTo.ReportDataProxy {
                     // Both paths receive the byte array as given, and the in-process call does not
                     // copy it first.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).CostBaseEtrPdf(pcTelnoFen, lcFinancialYear, CompanyAdd1, CompanyAdd2, CustomeParameter, tcFileName, tcReportType, tcExchange, tcBookType, tdFromdate, tdTodate);
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();
@@ -472,7 +472,7 @@ namespace FenraTo.ReportDataProxy {
                     // followed by the literals 0, "", "" and 0. Remotely, FileExt is the leading
                     // out argument and those trailing values are not sent.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getCashSegmentCostBasisRpt(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, EntireClients, tnShowPendingTrades, ref FileExt, 0, "", "", 0);
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();
@@ -520,7 +520,7 @@ namespace FenraTo.ReportDataProxy {
                     // out arguments, in the order lstSebiRegNo, listSummaryInfo, CashBill,
                     // DerivateBill, loXMLFile.
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getClientBillRpt(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, BillFilterString, SortingBy, EntireClients, tnEntireDates, tdStartDate, tdEndDate, ref lstSebiRegNo, ref listSummaryInfo, tnIgnoreConfirm, OptionType, ref CashBill, ref DerivateBill, objClientBillFilterCriteria, tnClearbalance, tnProductcode, ref loXMLFile, 1);
                     else
                     {
                         var client = ServiceFactory.CreateMyReportsClient();

@@ -29,7 +29,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).ExportClientBillRpt(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, BillFilterString, SortingBy, EntireClients, objBillFilterCriteria, tnEntireDates, tdStartDate, tdEndDate, ref lstSebiRegNo, ref listSummaryInfo, tnIgnoreConfirm, OptionType, ref CashBill, ref DerivateBill, objClientBillFilterCriteria, tnProductcode, string.Empty, 1);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -61,7 +63,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetClientBillDatFiles(tnAngleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tcFileLocation, transdt);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -93,7 +97,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetClientBillDatDownload(tnAngleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tcFileLocation, transdt);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -127,7 +133,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getClientBillExportList(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnDatasessionid, tcClientcode, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, ref tcXMLFileName, tnEntireDates, tdStartDate, tdEndDate, ref DownloadLoc, tnIgnoreConfirm, objClientBillFilterCriteria, OptionType, tnProductcode);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -164,7 +172,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetClientBillEntireBillRpt(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, tnEntireDates, tdStartDate, tdEndDate, ref listSebiRegno, ref listSummaryInfo, tnIgnoreConfirm, ref XmlFilename, OptionType, ref CashBill, ref DerivateBill, tnProductcode, 1);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -197,7 +207,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetClientBillDosReport(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, tnEntireDates, tdStartDate, tdEndDate, ref lstSebiRegino, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, gcSetupDate, gcSetupTime, tnProductcode, tnPageSkipPerClient);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -230,7 +242,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosCTCLTerminal(tcfilename, tncopies, tnFileType, tcFirmname, ref p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -263,7 +277,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosInstMast(tcfilename, tncopies, tnFileType, tcFirmname, ref p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -295,7 +311,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getBranchwiseExpense(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcFirmfilter, tcoptnname, PreFinancialYear);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -328,7 +346,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetDosSlipMaster(ccboDepository, ccboDepositoryBooktype, tcfilename, tncopies, tnFileType, nchkentDepo, nchkentSliptype, tcFirmname, ref p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -361,7 +381,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getEmailFaxAutomateGrid(tcMainstring, DosReport, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname, ref p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -394,7 +416,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosBankreco(tcBankcode, tcBankName, tdOpendate, tnRecomade, tcfilename, tncopies, tnFileType, tcFirmname, gcSetupDate, gcSetupTime, PreFinancialYear, ref p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();

@@ -9,7 +9,9 @@ namespace FenraTo.ReportDataProxy {
                                                       Model.clsZipFile ___mReturn = null;
                 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getBulkdealdetailsDosFile(FileName, TransactionDate, cOutputFileName, tnNoOfCopies, Settlement, tcAction, BulkTrades, RunDate, RunTime);
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.getBulkdealdetailsDosFile(FileName, TransactionDate, cOutputFileName, tnNoOfCopies, Settlement, tcAction, BulkTrades, RunDate, RunTime);
                                                           }
@@ -36,7 +38,9 @@ namespace FenraTo.ReportDataProxy {
 																										      string VFinanceBalFile = string.Empty; 
 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn      = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).MergedContract(tcCashsettlementfilter, tcFosettlementfilter, tcSettlementfilter, tcLedgerfilter, tcDigitalfilter, tcContractFilter, tcBillChargesFilter, tcClientfilter, tcExchangefilter, tdTransactiondate, tnPrintbouncedcontract, tnOnlyfailures, tnAnglselection, tlContbillcombine, tcExchangeOperation, tcScripfilter, tnSortorder, tnEntirecontract, tnStartcontractno, tnEndcontractno, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, tcCliinstfilter, tnIgnoreinstitution, tcStartClientCode, tcEndClientCode, ExchangeWiseCont, tcDeliverystatus, tnPrintatHo, out vXmlFileName, out lstFilePaths, out VOpenPosFile, tblasttradedt, out VFinanceBalFile, UserName, Password, DataString, FinancialYear, FirmNumber, ReportType, ReportLocation, tcDigitalprovider, OptType, tnNoofCopies, tnGSTContract, tnSegment, tnEnableclearcorp, tnExcludeGstclients, tnOnlyQrcodeclients);
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.MergedContract(out vXmlFileName, out lstFilePaths, out VOpenPosFile, out VFinanceBalFile, tcCashsettlementfilter, tcFosettlementfilter, tcSettlementfilter, tcLedgerfilter, tcDigitalfilter, tcContractFilter, tcBillChargesFilter, tcClientfilter, tcExchangefilter, tdTransactiondate, tnPrintbouncedcontract, tnOnlyfailures, tnAnglselection, tlContbillcombine, tcExchangeOperation, tcScripfilter, tnSortorder, tnEntirecontract, tnStartcontractno, tnEndcontractno, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, tcCliinstfilter, tnIgnoreinstitution, tcStartClientCode, tcEndClientCode, ExchangeWiseCont, tcDeliverystatus, tnPrintatHo, tblasttradedt, UserName, Password, DataString, FinancialYear, FirmNumber, ReportType, ReportLocation, tcDigitalprovider, OptType, tnNoofCopies, tnGSTContract, tnSegment, tnEnableclearcorp, tnExcludeGstclients, tnOnlyQrcodeclients);
                                                           }
@@ -82,7 +86,9 @@ namespace FenraTo.ReportDataProxy {
                                                       string ___mReturn = null;
                 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                      	      ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).MarginDeclEntirePDF(tcFileName, tcTelnoFen, tdTranDate, lcOutputFormat, tnPOAValue, tnPPOAValue, tnExposureMargin, tnHairCutApply, tnScripVarMargin, tnCustomFormat, tnMasterAsAddition, tcBlackColour, tcSpecialMessage, tnLatestCircular);
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.MarginDeclEntirePDF(tcFileName, tcTelnoFen, tdTranDate, lcOutputFormat, tnPOAValue, tnPPOAValue, tnExposureMargin, tnHairCutApply, tnScripVarMargin, tnCustomFormat, tnMasterAsAddition, tcBlackColour, tcSpecialMessage, tnLatestCircular);
                                                           }
@@ -105,7 +111,9 @@ namespace FenraTo.ReportDataProxy {
                                                       string ___mReturn = null;
                 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getWeeklyLedgerEntirePDF(tcClientXMLFile, tcClientCode, tcClientcodefilter, tdStartDate, tdEndDate, PreFinancialYear, tnVirtualLedger, tnPrintonlybounced, tnPrintonlyFailures, tdTransactiondate, tnIgnoreeconfirm);
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.getWeeklyLedgerEntirePDF(tcClientXMLFile, tcClientCode, tcClientcodefilter, tdStartDate, tdEndDate, PreFinancialYear, tnVirtualLedger, tnPrintonlybounced, tnPrintonlyFailures, tdTransactiondate, tnIgnoreeconfirm);
                                                           }
@@ -128,7 +136,9 @@ namespace FenraTo.ReportDataProxy {
                                                       string ___mReturn = null;
                 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).CreateZip(arr);
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.CreateZip(arr);
                                                           }
@@ -152,7 +162,10 @@ namespace FenraTo.ReportDataProxy {
                                                       System.Collections.Generic.List<string> DataFileName = null; 
 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).StockRegisterData(tnEntireClient, tnEntireBranch, tnEntireDP, tcClientCode, tcBranchFilter, tcDpCode, tcDPID, tcPoolTransaction, tdStartdate, tdEnddate, tnCorporateAction, CalledFrom, tnEntirescrip, tcScripfilter, out DataFileName
+                                                              );
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.StockRegisterData(out DataFileName, tnEntireClient, tnEntireBranch, tnEntireDP, tcClientCode, tcBranchFilter, tcDpCode, tcDPID, tcPoolTransaction, tdStartdate, tdEnddate, tnCorporateAction, CalledFrom, tnEntirescrip, tcScripfilter);
                                                           }
@@ -176,7 +189,9 @@ namespace FenraTo.ReportDataProxy {
                                                       Model.clsZipFile ___mReturn = null;
                 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).DosStockRegister(cZipFileName, calledFor, tnCopies, CompName, TranDate, LedgerDate);
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.DosStockRegister(cZipFileName, calledFor, tnCopies, CompName, TranDate, LedgerDate);
                                                           }
@@ -199,7 +214,9 @@ namespace FenraTo.ReportDataProxy {
                                                       Model.clsZipFile ___mReturn = null;
                 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GenerateClientStockRegister(tdStartdate, tdEnddate, telnoFen, filename, clientWise, Address1, address2, FinYear, icExchangeFormat);
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.GenerateClientStockRegister(tdStartdate, tdEnddate, telnoFen, filename, clientWise, Address1, address2, FinYear, icExchangeFormat);
                                                           }
@@ -223,7 +240,11 @@ namespace FenraTo.ReportDataProxy {
                                                       string p_OutputType = string.Empty; 
 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetDosDirectClientMaster(tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname, 
+                                                                                                                                                                  out p_OutputType
+                                                              );
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.GetDosDirectClientMaster(out p_OutputType, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname);
                                                           }
@@ -248,7 +269,10 @@ namespace FenraTo.ReportDataProxy {
                                                       string p_OutputType = string.Empty; 
 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).WinReportUser(ChkDate, DtFrom, DtTo, out p_OutputType
+                                                              );
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.WinReportUser(out p_OutputType, ChkDate, DtFrom, DtTo);
                                                           }
@@ -298,7 +322,10 @@ namespace FenraTo.ReportDataProxy {
                                                       string p_OutputType = string.Empty; 
 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).WinReportProfileAudit(ChkDate, DtFrom, DtTo, out p_OutputType
+                                                              );
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.WinReportProfileAudit(out p_OutputType, ChkDate, DtFrom, DtTo);
                                                           }
@@ -348,7 +375,10 @@ namespace FenraTo.ReportDataProxy {
                                                       string p_OutputType = string.Empty; 
 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).WinUserAuditRepDeatails(ChkDate, DtFrom, DtTo, out p_OutputType
+                                                              );
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.WinUserAuditRepDeatails(out p_OutputType, ChkDate, DtFrom, DtTo);
                                                           }
@@ -373,7 +403,10 @@ namespace FenraTo.ReportDataProxy {
                                                       string p_OutputType = string.Empty; 
 
                                                       try {
-                                                          if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                                                          if (this.TwoTier) {
+                                                              ___mReturn = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GroupAuditWinReport(ChkDate, DtFrom, DtTo, out p_OutputType
+                                                              );
+                                                          } else {
                                                               MyServiceClient ___Client = ServiceFactory.CreateMyReportsClient();
                                                               ___mReturn = ___Client.GroupAuditWinReport(out p_OutputType, ChkDate, DtFrom, DtTo);
                                                           }

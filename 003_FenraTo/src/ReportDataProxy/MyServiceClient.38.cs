@@ -16,7 +16,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.WinRepUserLogin(ChkDate, DtFrom, DtTo, out p_OutputType);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -56,7 +59,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.billplusfinance(dtStartDate, dtEndDate);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -92,7 +98,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getBillFinancialFile(cOutputFileName, DateTime, tnNoOfCopies, Telnofen, tcAction, SummaryReport, FileName);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -139,7 +148,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.StampCharges(tnEntireExchange, tcExchange, tcStateselection, StartDate, EndDate, OptionName, tnBondstampcharges, tnIncludeauction, out tcRepFileName);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -183,7 +195,13 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        // Here the out arguments sit in the middle and at the end of the list, and
+                        // the remote proxy keeps the same positions. Inserting a parameter must
+                        // keep loOutputfile after tdJournaldate and loGCSTdet last on both paths.
+                        mResult = ss.statestampchargesjv(tdStartdate, tdEnddate, tnDatasessionid, tcSeriescode, tcSeriestag, tnEntireexchange, tcExchcode, tcExchangeoperation, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tdJournaldate, out loOutputfile, tnAngleselection, tnBondstampcharges, tnIncludeauction, OptionName, lnEntireZone, lcZone, lnEntireBranch, lcBranch, lnEntireRegion, lcRegion, tnFinancePosting, out loGCSTdet);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -247,7 +265,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getCashSegmentFile(cOutputFileName, DateTime, tnNoOfCopies, Telnofen, tcAction, FileName, StartDate, EndDate, OptionName, COState);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -291,7 +312,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getExciseTaxPayable(tnAngleSelection, ldStartDate, ldEndDate, lnEntireExchange, lcExchange, lcMainstring, lcSubstring, lnEntireZone, lcZone, lnEntireBranch, lcBranch, lnEntireRegion, lcRegion);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -338,7 +362,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getExciseFile(cOutputFileName, DateTime, tnNoOfCopies, Telnofen, tcAction, FileName, StartDate, EndDate);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -384,7 +411,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss=new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getGSTTaxPayable(tnAngleSelection, ldStartDate, ldEndDate, lnEntireExchange, lcExchange, lcMainstring, lcSubstring, lnEntireZone, lcZone, lnEntireBranch, lcBranch, lnEntireRegion, lcRegion, tnFinancePosting, CsvFileName, out lcClientDtlXML, out lcJvIncomeXML, out lcB2cXml);
+                    }
                     else
                     {
                         MyServiceClient ss=ServiceFactory.CreateMyReportsClient();
@@ -445,7 +475,12 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss=new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        // In-process, the out parameter is the third argument. The remote proxy
+                        // takes it first.
+                        mResult = ss.getGSTTaxExport(tnAngleSelection, tcXMLFileName, out lcOutFileName, tcJvXmlfile, tcB2cxmlfile);
+                    }
                     else
                     {
                         MyServiceClient ss=ServiceFactory.CreateMyReportsClient();
@@ -487,7 +522,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getPercOfExchTurn(ldStartDate, ldEndDate, OptionName);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -524,7 +562,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getDOSPercOfExch(tcOutputFileName, noOfCopies, tcAction, lcFileName, ldStartDate, ldEndDate, OptionName);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -566,7 +607,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getDOSLienFund(tcOutputFileName, noOfCopies, tcAction, FileName, lnEntireDate, ldStartDate, ldEndDate, tcOrderBy, OptionName, MissingPAN, tnAcrosssegment);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -611,7 +655,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getLienFundTr(lnEntireDate, ldStartDate, ldEndDate, tcOrderBy, OptionName, MissingPAN, tnAcrosssegment);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -651,7 +698,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getBankDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, lcSubString);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -691,7 +741,13 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        // The in-process method takes one more trailing string argument than the
+                        // remote operation. It is passed as a literal here, so callers of this
+                        // wrapper cannot set it.
+                        mResult = ss.getBeneficiaryholding(tnEntireexchange, tcExchange, tdTransactiondate, tcBeneficiaryfilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tdMarketdate,"");
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();
@@ -737,7 +793,10 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        SolvoRa.Report.ReportService.MyService ss = new SolvoRa.Report.ReportService.MyService(CurrentUserObj);
+                        mResult = ss.getBeneficiaryPledge(tdHoldingupto, tdMarketdate, tcPledgefilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter);
+                    }
                     else
                     {
                         MyServiceClient ss = ServiceFactory.CreateMyReportsClient();

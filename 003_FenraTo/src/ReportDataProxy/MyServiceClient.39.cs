@@ -23,7 +23,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avwi.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwi.CurrentUserObj).getDailyTransactionDos(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, ref state.p_OutputType, DtStartDate, DtEndDate);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -76,7 +78,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avwm.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwm.CurrentUserObj).getDosMargin(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, ref state.p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -125,7 +129,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avwq.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwq.CurrentUserObj).GetChequeDishonourDet(ldStartDate, ldEndDate, tcClientcode);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -228,7 +234,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avwy.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwy.CurrentUserObj).GetVarMarginDetails(ldStartDate, ldEndDate, tcClientcode);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -301,7 +309,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxc.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxc.CurrentUserObj).getClientPledgeReport(tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcOutput, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, ref state.tcExportfile, ref state.tczipfile, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -378,7 +388,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxg.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxg.CurrentUserObj).getClientPledgeDosFile(tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tnNoofCopies, tcOutput, tcOutputFile, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, ref state.tcExportfile, ref state.tczipfile, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -435,7 +447,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxk.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxk.CurrentUserObj).getDospoatomarketinstruction(tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename, ref state.p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -492,7 +506,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxo.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxo.CurrentUserObj).getDospoatobeninstruction(tcdwFilename, tdPoadate, tcDpid, tcDepository, tdExecutiondate, tcBendpcode, tnFileType, tncopies, tcfilename, tnExtraLine, ref state.p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -540,7 +556,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxs.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxs.CurrentUserObj).SMSDetailsReport(vmodSMSDetailReportparam, ref state.p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -587,7 +605,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avxw.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxw.CurrentUserObj).getclientbrokslabdtl(mClientBrokerageParam);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -633,7 +653,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avya.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avya.CurrentUserObj).GetDelSharesDematName(objDelSharesDematCriteria);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -679,7 +701,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avye.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avye.CurrentUserObj).ExportDelSharesRpt(objDelSharesDematCriteria);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -730,7 +754,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avyi.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avyi.CurrentUserObj).getDosClientTurnplusbrok(_Turnover, tcfilename, tncopies, tnFileType, OptionTyp, ref state.p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
@@ -802,7 +828,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (avym.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new SolvoRa.Report.ReportService.MyService(avym.CurrentUserObj).getdosbrokdatecompare(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter, tnFileType, tncopies, tcfilename, OrderBy, ref state.p_OutputType);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();

@@ -38,7 +38,7 @@ namespace FenraTo.ReportDataProxy
                     // branches must take the same arguments in the same meaning so that either
                     // mode returns the same report.
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetRunningBalanceName(objRunningBalanceCriteria);
                     else
                     {
                         // A new client is created on every call, so no channel state is shared
@@ -78,7 +78,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).ExportRunningBalance(objRunningBalanceCriteria);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -109,7 +109,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).DownloadFile(FileName);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -138,7 +138,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).DownloadFileWeb(FileName);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -167,7 +167,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GlobalArbitrage(dtUpdateDate, dtMarketDate, OptionName);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -196,7 +196,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GlobalArbitrageDos(FileName, dtUpdateDate, dtMarketDate, ctxtFileName, tcAction, tnNoOfCopies, RunDate, RunTime, OptionName);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -229,7 +229,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).DosNbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tcPoaFirmnumber, tdPoadate, tdFinancedate, tdMarketdate, tnFileType, tncopies, tcfilename, OrderBy, out p_OutputType, tnTransfermodeclearance);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -262,7 +262,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).StockstoUnpledge(tcMainString, tcSubstring, tcExchangecode, tcBooktypecode, tnStartsettlement, tcNodelfilter, tcPhysicalfilter, tcDematfilter, tcSettlementfilter, tcDpid, tdHoldingupto, tcBentopoolFilter, tnShortagebuffer);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -291,7 +291,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).SecuritiesFirmDos(FileName, TransactionText, ExpectedText, ctxtFileName, tcAction, tnNoOfCopies, RunDate, RunTime);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -323,7 +323,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getWinActualprofitloss(_ActualprofitlossParam, OptType, PDFTF, out p_OutputType, 1);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -357,7 +357,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getWinActualprofitloss4Preview(_ActualprofitlossParam, OptType, PDFTF, out p_OutputType);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -392,7 +392,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).DeliveryPosition(tcDematsettlementfilter, tcClientfilter, tcScripfilter, tcMainstring, tcSubstring, tcNodelfilter, tcPhysicalfilter, tcDematfilter, tcSettlementfilter, OptionType, tcStartclientname, tcEndclientname, tcStartclientcode, tcEndclientcode, tcStartscripcode, tcEndscripcode, tcStartscripname, tcEndscripname, out OrderBy, DeliveryStatus);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -424,7 +424,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDeliveryPositionDosFile(tcDematsettlementfilter, NoCopies, SendOutputto, tcMainstring, tcSubstring, tcNodelfilter, tcPhysicalfilter, tcDematfilter, tcSettlementfilter, OptionType, tcStartclientname, tcEndclientname, tcStartclientcode, tcEndclientcode, tcStartscripcode, tcEndscripcode, tcStartscripname, tcEndscripname, DtTrans, out OrderBy, IsPageSkip, DeliveryStatus);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -453,7 +453,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).ExportDeliveryPosition(objDelSharesDematCriteria, FileName);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -482,7 +482,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getStockAgeing(tnEntireexchange, tcExchange, tdHoldingdate, tcBeneficiaryfilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tdMarketdate);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -511,7 +511,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).PledgeInstruction(tnEntireserial, tnStartserialno, tnEndserialno, tdExecutiondate, tdMarketdate);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();
@@ -540,7 +540,7 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getPledgeeInstructionDosFile(Depositor, DPID, FileName, ExecutionDate, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
                     else
                     {
                         var proxy = ServiceFactory.CreateMyReportsClient();

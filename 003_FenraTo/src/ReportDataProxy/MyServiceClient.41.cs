@@ -23,7 +23,9 @@ namespace FenraTo.ReportDataProxy {
                     // the current user object. Otherwise the call goes through a WCF client built
                     // by the factory. Both paths must get the same arguments in the same order so
                     // that results match.
-                    if (awbg.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awbg.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awbg.CurrentUserObj).UnPledgeInstruction(tnEntireserial, tnStartserialno, tnEndserialno, tdExecutiondate);
+                    }
                     else {
                         // A new client is created for every request and is never closed or reused
                         // here, so each call stands alone and no channel state is shared between
@@ -108,7 +110,9 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awbk.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awbk.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awbk.CurrentUserObj).getUnPledgeeInstructionDosFile(Depositor, DPID, FileName, ExecutionDate, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getUnPledgeeInstructionDosFile(Depositor, DPID, FileName, ExecutionDate, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
@@ -156,7 +160,9 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awbo.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awbo.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awbo.CurrentUserObj).getPoolDetailsRpt(param);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getPoolDetailsRpt(param);
@@ -219,7 +225,9 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awbs.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awbs.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awbs.CurrentUserObj).getDormantDosFile(TransactionDate, NoOfDays, FileName, cOutputFileName, RunDate, RunTime, tnNoOfCopies, tcCompnayName, tcAction);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getDormantDosFile(TransactionDate, NoOfDays, FileName, cOutputFileName, RunDate, RunTime, tnNoOfCopies, tcCompnayName, tcAction);
@@ -276,7 +284,12 @@ namespace FenraTo.ReportDataProxy {
                 // call throws before the out or ref argument is assigned.
                 completion.tcDormantAccfile = string.Empty;
                 try {
-                    if (awbw.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awbw.TwoTier) {
+                        // The in-process method returns the file name through a ref parameter, and
+                        // the WCF proxy returns it through an out parameter. The field is passed
+                        // to whichever path runs.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awbw.CurrentUserObj).getDormantaccountdetails(ldTranDate, tnTotaldays, tnIncludepreviousyear, OptionType, ref completion.tcDormantAccfile);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getDormantaccountdetails(ldTranDate, tnTotaldays, tnIncludepreviousyear, OptionType, out completion.tcDormantAccfile);
@@ -346,7 +359,9 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awca.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awca.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awca.CurrentUserObj).getBillsummaryInformation(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, MainString, tdStartDate, tdEndDate, OptionType);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getBillsummaryInformation(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, MainString, tdStartDate, tdEndDate, OptionType);
@@ -412,7 +427,12 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awce.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awce.TwoTier) {
+                        // The in-process call passes an extra trailing argument of 1, but the
+                        // remote call below has no such argument. Any change to that value affects
+                        // only the TwoTier path.
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awce.CurrentUserObj).getBillsummaryInformationMail(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, MainString, tdStartDate, tdEndDate, OptionType, 1);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.getBillsummaryInformationMail(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, MainString, tdStartDate, tdEndDate, OptionType);
@@ -460,7 +480,9 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awci.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awci.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awci.CurrentUserObj).GetShareIOReportName(objNotionalProfitLoss);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetShareIOReportName(objNotionalProfitLoss);
@@ -507,7 +529,9 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awcm.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awcm.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awcm.CurrentUserObj).ExportShareIOReportName(objNotionalProfitLoss);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.ExportShareIOReportName(objNotionalProfitLoss);
@@ -568,7 +592,9 @@ namespace FenraTo.ReportDataProxy {
                 // Starts as an empty string so the output type is defined when the call fails.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (awcq.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awcq.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awcq.CurrentUserObj).getRptStockValuation(tnAngleselection, tdHoldingupto, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, ref completion.p_OutputType);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         // In the WCF proxy signature the out parameter comes first, while the
@@ -645,7 +671,9 @@ namespace FenraTo.ReportDataProxy {
                 // Starts as an empty string so the output type is defined when the call fails.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (awcu.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awcu.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awcu.CurrentUserObj).DosBusinessVolume(tnEntireexchange, tnEntireProduct, tcProductCode, tcProdDesc, tcExchangecode, tnEntrireDate, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, ref completion.p_OutputType);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         // The out parameter is the first argument on the proxy but the last ref
@@ -708,7 +736,9 @@ namespace FenraTo.ReportDataProxy {
                 // Starts as an empty string so the output type is defined when the call fails.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (awcy.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awcy.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awcy.CurrentUserObj).getDosInitialmargin(tcInitialMarginParam, tcfilename, tncopies, tnFileType, OptionTyp, ref completion.p_OutputType);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         // The proxy takes the output type first as an out argument, and the
@@ -761,7 +791,9 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awdc.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awdc.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awdc.CurrentUserObj).GetMarginStatDatFiles(tcInitialMarginParam, tcFileLocation, trasdt);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetMarginStatDatFiles(tcInitialMarginParam, tcFileLocation, trasdt);
@@ -821,7 +853,9 @@ namespace FenraTo.ReportDataProxy {
                 // Starts as an empty string so the output type is defined when the call fails.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (awdg.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awdg.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awdg.CurrentUserObj).getDosInternetTradingvolume(tnEntiredates, tdStartdate, tdEnddate, tcExchangefilter, tnFileType, tncopies, tcfilename, tnStrikepriceplusprem, ref completion.p_OutputType);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         // The proxy takes the output type first as an out argument, and the
@@ -920,7 +954,9 @@ namespace FenraTo.ReportDataProxy {
                 // Starts as an empty string so the output type is defined when the call fails.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (awdk.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awdk.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awdk.CurrentUserObj).getCashBankSummarySC(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcOption, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntireexchange, TelnoFen, tcCashbankName, tnEntFirm, Firmname, p_XmlFileName, tnCopies, tcproductDisp, tncopgReportoutpu, PreFinancialYear, ref completion.p_OutputType);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         // The 23 request arguments follow the out parameter and must keep the same
@@ -976,7 +1012,9 @@ namespace FenraTo.ReportDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (awdo.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awdo.TwoTier) {
+                        completion.mResult = new SolvoRa.Report.ReportService.MyService(awdo.CurrentUserObj).GetMonthlyTradingVolume(lnEntiredate, ldStartdate, ldEnddate, tcExchangefilter);
+                    }
                     else {
                         client = ServiceFactory.CreateMyReportsClient();
                         completion.mResult = client.GetMonthlyTradingVolume(lnEntiredate, ldStartdate, ldEnddate, tcExchangefilter);

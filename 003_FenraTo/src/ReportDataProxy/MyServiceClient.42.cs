@@ -49,7 +49,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getExportdemat(tcDatacriteria, tdStartdate, tdEnddate, tnIncludebeneficiary, tnEntireexchange, tcExchangecode, tnConfirmationStment, tnFileType, tncopies, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, ref completion.OutputType, tnEconfirmFlag);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -104,7 +106,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetEarlyDpDetails();
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -172,7 +176,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetEarlypayIn(tnLastserialno, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcCashsettlementfilter, tcExcashsettlementfilter, tcOperation, tnReinitialize, tnClubisin, tcOrderby, tcDematsettlementfilter, tlPrincipaltoearlypayin, tdTransactiondate);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -231,7 +237,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getEarlypayinDosFile(DpName, tcAction, Address, DpId, MarketType, Vallan, Executiondate, SerialNo, tnNoOfCopies, lnExtraBlankLine, tcFilenName, lstEarlypayin, tnActualDeliveries, ref completion.lstNotional);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -299,7 +307,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GenerateCliPwd(tnEntireclient, tcStartclient, tcEndclient, tnTimeselection, tdStartDate, tdEndDate, tnResetPwd, tnCliCodeasPwd, tcCliCodeSelection, tnPwdLength, tnLowercaseChar, tnNumericChar, tnUppercaseChar, tnSpecialChar, tcClientcodefilter, OptionName);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -351,7 +361,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetgeneratePwdDosFile(FileName, tcOutputFileName, tnNoOfCopies, tcOutput, tcCompnayName, RunDate, RunTime, OptionName);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -411,7 +423,11 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // txtmsg sits between tcClientcodefilter and OptionName, both strings, so
+                        // misplacing it would still compile.
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).SendPDFforPWD(tnEntireclient, tcStartclient, tcEndclient, tnTimeselection, tdStartDate, tdEndDate, tnResetPwd, tnCliCodeasPwd, tcCliCodeSelection, tnPwdLength, tnLowercaseChar, tnNumericChar, tnUppercaseChar, tnSpecialChar, tcClientcodefilter, txtmsg, OptionName);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -470,7 +486,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getPasswordDetails(tnEntireclient, tcStartclient, tcEndclient, tnTimeselection, tdStartDate, tdEndDate, tnResetPwd, tnCliCodeasPwd, tcCliCodeSelection, tnPwdLength, tnLowercaseChar, tnNumericChar, tnUppercaseChar, tnSpecialChar, tcClientcodefilter, OptionName);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -527,7 +545,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetCollStatmentRpt(tnAngleselection, tcClientfilter, tcStartclientname, tcEndclientname, tdStartTransactiondate, tdEndTransactiondate, tcStatus, tcExchangecode, tcStartclientcode, tcEndclientcode);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -583,7 +603,9 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getITTurnoverSumm(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, tcOptionType, tcReportOutput, ref completion.tcOutput);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -651,7 +673,12 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Three ref outputs trail the in-process call in the order tcXMLFileName,
+                        // tcXMLClientFileName, tcDigFileName. The remote call takes the same three
+                        // as leading outs in the same order.
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).getInvoicenumber(tnAngleselection, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tnStartinvoicenumber, tnEndinvoicenumber, tnParticularbranch, tcBranchfilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcServicestate, tcDigProvider, tcFilePath, lDebitNote, ref completion.tcXMLFileName, ref completion.tcXMLClientFileName, ref completion.tcDigFileName);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -706,7 +733,11 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The in-process and remote calls take the same single argument, so this
+                        // path has no ordering risk.
+                        completion.Result = new SolvoRa.Report.ReportService.MyService(Client.CurrentUserObj).GetSpanLatepayPDF(_param);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();
@@ -757,7 +788,11 @@ namespace FenraTo.ReportDataProxy
                 try
                 {
                     if (Client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Here the in-process service is constructed without the current user
+                        // object, unlike the other calls.
+                        completion.Result = new SolvoRa.Report.ReportService.MyService().getPoaToNbfcBenDosFile(tcDpId, tcDepository, tcAction, tdExecutiondate, tcSerialNo, tnNoOfCopies, tcFileName, lstPoaToNbfcBen);
+                    }
                     else
                     {
                         MyServiceClient proxy = ServiceFactory.CreateMyReportsClient();

@@ -12,7 +12,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getPledgeHolding(tdHoldingupto, tdMarketdate, tcPledgefilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -40,7 +42,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getBenTransactionstmt(tnEntireexchange, tcExchange, tdStartdate, tdEnddate, tcBeneficiaryfilter, tnInclDirectpayout, tcUploadTrantype, tcScripfilter, tcClientfilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tcOptionType, tdMarketdate, tnIncludenotionalentries);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -69,7 +73,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosDematregister(tcSettlementfilter, tcTransactiontype, tdTransactiondate, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, tcScripfilter, tcClientfilter, IsZoom, ref p_OutputType);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -98,7 +104,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosPledgeRegister(tdStartdate, tdEnddate, tnFileType, tcOrderdataby, tncopies, tcfilename, OptionType, out p_OutputT, tnOnlyError);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -127,7 +135,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosNBFCRegister(tdTransactionDate, tcExchangBooktype, tcSettlementfilter, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, out p_OutputType);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -156,7 +166,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosNotionalRegister(tdTransactionDate, tcExchangBooktype, tcSettlementfilter, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, out p_OutputType);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -184,7 +196,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).GetNbfcLetters(todayDate, tcNbfcFirmnumber, tnUserdefined);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -212,7 +226,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).ExportNBFCPLedgeeRpt(FName, TelnoFen, PANNumber, dtTodayDate);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -240,7 +256,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getPOAIdeDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -300,7 +318,9 @@ namespace FenraTo.ReportDataProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosArbitrageSmry(tdStartdate, tdEnddate, tdMarketdate, tdProfitStartdate, tdProfitEnddate, tdProfitmarketdate, tnAngleselection, tnFileType, tncopies, tcfilename, OptionType, out p_OutputType);
+                        }
                         else
                         {
                             var chClient = ServiceFactory.CreateMyReportsClient();
@@ -329,7 +349,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosActualProfitLoss(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmfilter, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, tdMarketdate, out p_OutputType);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -360,7 +382,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getWindowRptdemattrans(tcDatacriteria, tdStartdate, tdEnddate, tnIncludebeneficiary, tnEntireexchange, tcExchangecode, tnConfirmationStment, tnFileType, tncopies, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, PdfTF, out p_OutputType);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -390,7 +414,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosContractregister(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OrderBy, out p_OutputType);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
@@ -419,7 +445,9 @@ namespace FenraTo.ReportDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new SolvoRa.Report.ReportService.MyService(CurrentUserObj).getDosBasket(tcFilename, tdTransactiondate, tnFileType, tncopies, tcfilename, OptionType, out p_OutputType);
+                    }
                     else
                     {
                         var chClient = ServiceFactory.CreateMyReportsClient();
