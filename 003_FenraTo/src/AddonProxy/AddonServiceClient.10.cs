@@ -15,7 +15,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.albb.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.albb.TwoTier) {
+                        completion.mResult = new BLL.bllOffsetDrCr(this.albb.CurrentUserObj).ClientDatatable(this.ctxtOffsetac, this.SubString);
+                    } else {
                         // A new service client is made for each call, so calls do not share a
                         // channel.
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
@@ -78,7 +80,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllOffsetDrCr(this.Client.CurrentUserObj).Offsetdrcrexepr(this.vGetOffDeCrExeParm);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.Offsetdrcrexepr(this.vGetOffDeCrExeParm);
                     }
@@ -120,7 +124,11 @@ namespace FenraTo.AddonProxy {
                 completion.Owner = this;
                 completion._Exception = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // The business layer's return value, if any, is not used. Completion of
+                        // the call is the only signal.
+                        new BLL.bllUserConfig(this.Client.CurrentUserObj).UserConfig(this.UserConfig);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         service.UserConfig(this.UserConfig);
                     }
@@ -162,7 +170,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllUserConfig(this.Client.CurrentUserObj).getUserConfigDetails();
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.getUserConfigDetails();
                     }
@@ -205,7 +215,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllUserConfig(this.Client.CurrentUserObj).GetCompanyMastertDetails();
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.GetCompanyMastertDetails();
                     }
@@ -246,7 +258,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllUserConfig(this.Client.CurrentUserObj).GetReportSettings();
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.GetReportSettings();
                     }
@@ -287,7 +301,9 @@ namespace FenraTo.AddonProxy {
                 completion.Owner = this;
                 completion._Exception = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        new BLL.bllUserConfig(this.Client.CurrentUserObj).UpdateSelectedTemplate(this.ID, this.lcAction);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         service.UpdateSelectedTemplate(this.ID, this.lcAction);
                     }
@@ -327,7 +343,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllUserConfig(this.Client.CurrentUserObj).GetAllTemplates();
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.GetAllTemplates();
                     }
@@ -380,7 +398,9 @@ namespace FenraTo.AddonProxy {
                 // two-tier path. The remote call overwrites it through out.
                 completion.tcXmlFileName = string.Empty;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllgetNorkomMast(this.Client.CurrentUserObj).LD_GetNorkomMast(this.tnEntireDate, this.tnEntireModified, this.tdFromDate, this.tdToDate, this.tnEntireBranch, this.tcBrcode, this.tnEntireRegion, this.tcRegCode, ref this.p_Error, ref completion.tcXmlFileName);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         // The remote path takes the error text by ref but the file name by out,
                         // while the two-tier path takes both by ref. The file name is set to empty
@@ -429,7 +449,12 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // The two-tier path fills RoleButtonArrey by ref, but Raise reports
+                        // client.RoleButton. Compare CommonRolesDetailsCall, which copies the
+                        // array into RoleButton after its business layer call.
+                        completion.mResult = new BLL.bllgetNorkomMast(this.Client.CurrentUserObj).getNorkomMasterDetails(ref this.Client.RoleButtonArrey);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         // The remote path writes the role list straight into the shared client
                         // field RoleButton. Raise reads it from there, not from the completion
@@ -477,7 +502,11 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // As with getNorkomMasterDetails, the two-tier path fills RoleButtonArrey,
+                        // while the event reports RoleButton.
+                        completion.mResult = new BLL.bllAutoCshBnk(this.Client.CurrentUserObj).getMasterDetails(ref this.Client.RoleButtonArrey);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         // The remote path writes the role list into the shared client field
                         // RoleButton, which Raise then reads.
@@ -523,7 +552,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoCshBnk(this.Client.CurrentUserObj).fnClientValidate(this.p_str, this.p_Error);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         // The error text is passed by value, so nothing the callee does to it
                         // comes back. Only the returned string is reported.
@@ -568,7 +599,11 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // The ref error text is written back into this call object. Raise then
+                        // reads the updated value from Owner.p_Error.
+                        completion.mResult = new BLL.bllAutoCshBnk(this.Client.CurrentUserObj).getClientDetails(this.tnRowHandle, this.tcClientCode, ref this.p_Error);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.getClientDetails(this.tnRowHandle, this.tcClientCode, ref this.p_Error);
                     }
@@ -614,7 +649,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoCshBnk(this.Client.CurrentUserObj).getChequeDetails(this.tcAcCode, this.tcCheque, ref this.p_Error);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         // The error text is updated by ref here, but only the zip result is passed
                         // on to the event.
@@ -660,7 +697,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoCshBnk(this.Client.CurrentUserObj).getClientFilter(this.tnCorrelate, this.tcSeriesBrCode, this.tcSearchFilter, ref this.p_Error);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         // The error text is updated by ref here, but only the zip result is passed
                         // on to the event.
@@ -706,7 +745,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoCshBnk(this.Client.CurrentUserObj).UpdateAutoCashBank(this.p_ComionStr, this.p_LoginDet, this.p_Str, ref this.p_msg);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         // The message is passed by ref. Whatever the service leaves in p_msg is
                         // reported next to the result.
@@ -754,7 +795,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllDigitalContract(this.Client.CurrentUserObj).getDigitalContract(this.Clientcode, this.StartDate, this.EndDate);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.getDigitalContract(this.Clientcode, this.StartDate, this.EndDate);
                     }
@@ -797,7 +840,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllDigitalContract(this.Client.CurrentUserObj).getDigitalContractClient(this.StartDate, this.EndDate, this.tcClientCode);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.getDigitalContractClient(this.StartDate, this.EndDate, this.tcClientCode);
                     }
@@ -839,7 +884,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllDigitalContract(this.Client.CurrentUserObj).DigtalContract(this._DigCont);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.DigtalContract(this._DigCont);
                     }
@@ -881,7 +928,9 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllDigitalContract(this.Client.CurrentUserObj).DigtalContractSave(this._DigCont);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.DigtalContractSave(this._DigCont);
                     }
@@ -925,7 +974,16 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // The two-tier business layer returns the roles as an array by ref. The
+                        // next line copies it into the RoleButton list so both paths leave their
+                        // result in the same field that Raise reports.
+                        completion.mResult = new BLL.bllLDClassLibrary(this.Client.CurrentUserObj).CommonRolesDetails(this.AddRole, this.EditRole, this.DeleteRole, ref this.Client.RoleButtonArrey);
+                        // Without this copy, the two-tier path would report whatever RoleButton
+                        // held from an earlier call. The list is a new copy, so later changes to
+                        // RoleButtonArrey do not show up in it.
+                        this.Client.RoleButton = new System.Collections.Generic.List<string>(this.Client.RoleButtonArrey);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         // The remote contract puts the out role list first, ahead of the three
                         // role names, while the business layer takes it last.
@@ -973,7 +1031,11 @@ namespace FenraTo.AddonProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // The range bounds and Option are passed on unchanged. Any check on them
+                        // is left to the callee.
+                        completion.mResult = new BLL.bllOffsetDrCr(this.Client.CurrentUserObj).SPBulkVouchDel(this.tcStarVou, this.tcEndVou, this.Option);
+                    } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         completion.mResult = service.SPBulkVouchDel(this.tcStarVou, this.tcEndVou, this.Option);
                     }

@@ -41,7 +41,10 @@ namespace FenraTo.AddonProxy {
                     // TwoTier runs the business layer in process under CurrentUserObj. Otherwise
                     // the same operation goes through the remote AddonService contract, whose
                     // parameter order can differ from the local method's.
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).LD_Britevan_PaymentReqClientlist(
+                                          tcMainstring);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.PaymentRequest_Britevan_ClientList(tcMainstring);
                     }
@@ -80,7 +83,13 @@ namespace FenraTo.AddonProxy {
                 // before setting it.
                 System.Collections.Generic.List<double> tnLastReqAmtToken = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        // The local business method takes its out list last, while the remote
+                        // contract takes it first (line 62). Keep the argument order matched to
+                        // each signature.
+                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).LD_Britevan_PaymentReq(
+                                          tcClientCode,   tnIntraday,   IncludeMarginAc, out tnLastReqAmtToken);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.PaymentRequest_Britevan(out tnLastReqAmtToken, tcClientCode,
                                           tnIntraday,   IncludeMarginAc);
@@ -115,7 +124,12 @@ namespace FenraTo.AddonProxy {
                 // the call threw before producing one.
                 System.Collections.Generic.List<string> lstError = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        // The local method has the out list last, and the remote contract has it
+                        // first.
+                        mResult = new BLL.bllOffsetDrCr(CurrentUserObj).ExecYearSpanreverse(
+                                          vGetOffDeCrExeParm,   _lstSettel, out lstError);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.ExecYearSpanreverse(out lstError, vGetOffDeCrExeParm,   _lstSettel);
                     }
@@ -145,7 +159,10 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllChqRetDetails(CurrentUserObj).getChqRetDetails(
+                                          param);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.getChqRetDetails(param);
                     }
@@ -173,7 +190,13 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        // Locally, the role list arrives as an array in the RoleButtonArrey member
+                        // and is copied into the RoleButton list. If the call throws before ToList
+                        // runs, RoleButton keeps whatever value it had before.
+                        mResult = new BLL.bllChqRetDetails(CurrentUserObj).getStatusMemoDetails(
+                                          out RoleButtonArrey); RoleButton = RoleButtonArrey.ToList<string>();
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         // The remote contract fills the RoleButton member directly as a
                         // List<string>.
@@ -207,7 +230,10 @@ namespace FenraTo.AddonProxy {
                 // The save result is a string, and it stays null when an exception is reported.
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllChqRetDetails(CurrentUserObj).SaveChqRetDetails(
+                                          list,   param);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.SaveChqRetDetails(list,   param);
                     }
@@ -236,7 +262,9 @@ namespace FenraTo.AddonProxy {
                 // Returns a plain string list, with no zip file wrapper.
                 System.Collections.Generic.List<string> mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllChqRetDetails(CurrentUserObj).getLastRowCbox();
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.getLastRowCbox();
                     }
@@ -264,7 +292,10 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllChqRetAuditDetails(CurrentUserObj).getChqRetAuditDetails(
+                                          param);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.getChqRetAuditDetails(param);
                     }
@@ -296,7 +327,10 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllClientMasterImport(CurrentUserObj).getClientImport(
+                                          tcFilename,   tnEmailstatus,   tcBendpcode,   tcBendpid,   tcTotalRec,   tcSucessRec,   tcRecPrec);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.getImportClientMaster(tcFilename,   tnEmailstatus,
                                           tcBendpcode,   tcBendpid,   tcTotalRec,   tcSucessRec,   tcRecPrec);
@@ -331,7 +365,10 @@ namespace FenraTo.AddonProxy {
                 // Starts at 0, so a failed call reports a count of 0 alongside the Error.
                 int vCount = 0;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpDetails(
+                                          vRecordnumber,   AllRecords,   tcOptiontype, out vCount, out RoleButtonArrey); RoleButton = RoleButtonArrey.ToList<string>();
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         // Remote call: the out parameters (the count and then the roles) come
                         // before the inputs.
@@ -369,7 +406,10 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllBasketBreakup(CurrentUserObj).getBasketBreakup(
+                                          lstBasketBreakUp,   OptionName);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.getBasketBreakup(lstBasketBreakUp,   OptionName);
                     }
@@ -397,7 +437,11 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        // The local method has a different name from the contract operation, but
+                        // it fills the same event.
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).GetExchangeDetails();
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.getExchangeDetailsWithBookType();
                     }
@@ -425,7 +469,12 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        // The local business method is UnMarkBankReco, and the remote operation is
+                        // UnMarkBankRecon. Both receive the same list and option name.
+                        mResult = new BLL.bllUnMarkBankRecon(CurrentUserObj).UnMarkBankReco(lstUnMarkBankReco,
+                                          OptionName);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.UnMarkBankRecon(lstUnMarkBankReco, OptionName);
                     }
@@ -453,7 +502,10 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getstockexhcangecode(
+                                          tcOperationtype);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.getstockexhcangecode(tcOperationtype);
                     }
@@ -481,7 +533,12 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        // Locally this calls UpdateBankRecoVoucher. The result is a string rather
+                        // than a zip file.
+                        mResult = new BLL.bllBankRecoVoucherDate(CurrentUserObj).UpdateBankRecoVoucher(
+                                          objBankRecoVoucherDateRequestSC);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.UpdateBankRecoVoucherDate(objBankRecoVoucherDateRequestSC);
                     }
@@ -512,7 +569,11 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).getSettlementMaster(
+                                          tnDatasessionid,   tnAngleselection,   tcExchangecode,
+                                          tcBooktypecode,   tnSettlement,   tdTransactiondate);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.getSettlementMaster(tnDatasessionid,   tnAngleselection,
                                           tcExchangecode,   tcBooktypecode,   tnSettlement,   tdTransactiondate);
@@ -541,7 +602,9 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).GetSpanPenaltyMasters();
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.getSpanPenaltyMasters();
                     }
@@ -572,7 +635,10 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).UpdateSpanPenalty(objSpanPenaltyJVRequest,
+                                          dtTransDate,   strOptionName);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.UpdateSpanPenalty(objSpanPenaltyJVRequest,   dtTransDate,
                                           strOptionName);
@@ -604,7 +670,10 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).getAccountDetails(
+                                          objAccountDetailsReq,   AccountType);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.getAccountDetails(objAccountDetailsReq,   AccountType);
                     }
@@ -632,7 +701,12 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        // The local path passes an extra false argument that the remote contract
+                        // does not take. The remote service decides that value on its side.
+                        mResult = new BLL.bllForm10DBVerification(CurrentUserObj).VerifyDetails(objVerificationReq,
+                                          false);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.VerifyDetails(objVerificationReq);
                     }
@@ -666,7 +740,11 @@ namespace FenraTo.AddonProxy {
                 // throws first.
                 Model.clsZipFile ScripExcep = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        // The out parameter comes first in both the local and the remote call.
+                        mResult = new BLL.bllForm10DBVerification(CurrentUserObj).GetFirmMaster(
+                                          out ScripExcep, lcException);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.GetFirmMaster(out ScripExcep, lcException);
                     }
@@ -699,7 +777,10 @@ namespace FenraTo.AddonProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllForm10DBVerification(CurrentUserObj).GetFirmChangeAmountHistory(
+                                          FirmNumber,   FinancialYear,   SecondFimrnumber);
+                    } else {
                         bllObject = ServiceFactory.CreateAddonServiceClient();
                         mResult = bllObject.GetFirmChangeAmountHistory(FirmNumber,   FinancialYear,
                                           SecondFimrnumber);

@@ -24,7 +24,9 @@ namespace FenraTo.AddonProxy {
                     // process under the current user; when it is false, the same operation goes
                     // through a newly created service client.
                     if (this.alhr.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllForm10DBVerification(this.alhr.CurrentUserObj).LASClientAutoMarkup(this.FirmNumber, this.FinancialYear, this.SecondFimrnumber);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -93,7 +95,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alhv.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllBasketBreakup(this.alhv.CurrentUserObj).getShortageTradeFile(this.lstShortageTrade);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -144,7 +148,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alhz.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllBasketBreakup(this.alhz.CurrentUserObj).getArbitrialCloseOut(this.lstArbitrialCloseOut);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -193,7 +199,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alid.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllOffsetDrCr(this.alid.CurrentUserObj).ExchangeMaster();
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -243,7 +251,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alih.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllOffsetDrCr(this.alih.CurrentUserObj).NilBrokerage(this.NilBrokerage);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -295,7 +305,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alil.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllJournalVoucher(this.alil.CurrentUserObj).ReinitializeJournalVoucher(this.VoucherType, this.tnReInitilization);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -345,7 +357,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alip.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllJournalVoucher(this.alip.CurrentUserObj).FillTotalParam();
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -394,7 +408,13 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alit.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        message = string.Empty;
+                        // The message the local call writes back is never read, and the remote
+                        // call has no such parameter. Both modes therefore report only the result,
+                        // or an exception.
+                        state.mResult = new BLL.bllBasketBreakup(this.alit.CurrentUserObj).getHavalaCopy(this.lstBasketBreakUp, ref message);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -444,7 +464,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alix.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllBasketBreakup(this.alix.CurrentUserObj).getCommodityDelivery(this.lstBasketBreakUp);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -494,7 +516,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljb.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllBasketBreakup(this.aljb.CurrentUserObj).getProductStockMovement(this.lstProductStockMovement);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -555,7 +579,13 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljf.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local call takes the file name and detail by ref at the end of its
+                        // argument list, while the remote call takes them as out parameters at the
+                        // front. Both write directly into the state fields that are later packed
+                        // into the event.
+                        state.mResult = new BLL.bllEffLedgerBal(this.aljf.CurrentUserObj).EffectiveLedgerBal(this.ClientCode, this.lnSegment, this.Segment, this.TransDate, this.lnExportclearbalance, this.lnForthadddr, this.tcOption, this.tcMainstring, this.tnEntirecompanies, ref state.tcFileName, ref state.vFileDetail);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -610,7 +640,11 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljj.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The bank-response output file comes back by ref in local mode and by out
+                        // in remote mode. Either way it lands in the same state field.
+                        result.mResult = new BLL.bllUnMarkBankRecon(this.aljj.CurrentUserObj).getBankResponse(this.lstBankResponse, ref result.loOutFile);
+                    }
                     else
                     {
                         webClient = ServiceFactory.CreateAddonServiceClient();
@@ -661,7 +695,12 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljn.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        message = string.Empty;
+                        // As in the havala copy request, the ref message is thrown away. Any
+                        // problem reaches the handler only if it is thrown.
+                        state.mResult = new BLL.bllBasketBreakup(this.aljn.CurrentUserObj).getNoDmtDelivery(this.lstNoDmtDelivery, this.tdTransDate, ref message);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -711,7 +750,15 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljr.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The market-rate refresh also returns role buttons through the owner's
+                        // shared RoleButtonArrey, passed by ref.
+                        state.mResult = new BLL.bllNBFCValuation(this.aljr.CurrentUserObj).RefreshMisMarketRate(ref this.aljr.RoleButtonArrey);
+                        // This turns the array into the list form that the remote branch produces
+                        // through its out parameter. If the refresh throws, this line never runs
+                        // and RoleButton is left as it was.
+                        this.aljr.RoleButton = new System.Collections.Generic.List<string>(this.aljr.RoleButtonArrey);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -767,7 +814,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljv.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllNBFCValuation(this.aljv.CurrentUserObj).MarketRateFile(this.lstMisMarketRateData);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -821,7 +870,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.aljz.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllUnMarkBankRecon(this.aljz.CurrentUserObj).GetCALTATRAContract(this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tcScripmasterfile);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -873,7 +924,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alkd.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllBasketBreakup(this.alkd.CurrentUserObj).GetSolvazaScrip(this.tdFromDate, this.tdToDate, this.OptionName);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -924,7 +977,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alkh.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllBasketBreakup(this.alkh.CurrentUserObj).GetAuditNotionalMF(this.tdFromDate, this.tdToDate);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -973,7 +1028,9 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alkl.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        state.mResult = new BLL.bllBasketBreakup(this.alkl.CurrentUserObj).getBranchCode();
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();
@@ -1020,7 +1077,11 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alkp.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Despite its name, tcOutputfile is a clsZipFile. It is filled by ref
+                        // locally and by out remotely.
+                        result.mResult = new BLL.bllOffsetDrCr(this.alkp.CurrentUserObj).SebiMtfOffsetdrcr(this.vGetOffDeCrExeParm, ref result.tcOutputfile);
+                    }
                     else
                     {
                         webClient = ServiceFactory.CreateAddonServiceClient();
@@ -1073,7 +1134,17 @@ namespace FenraTo.AddonProxy {
                 try
                 {
                     if (this.alkt.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // vCount and the owner's RoleButtonArrey are passed by ref, so the
+                        // business layer fills them in place. RoleButtonArrey belongs to the
+                        // client instance, which means every request on that client shares it.
+                        state.mResult = new BLL.BLLGlobaloffset(this.alkt.CurrentUserObj).getHRTEntryDetails(this.vRecordnumber, this.AllRecords, ref state.vCount, ref this.alkt.RoleButtonArrey);
+                        // This copies the array into a fresh list so that RoleButton has the same
+                        // shape in both modes: the remote call returns a list directly, while the
+                        // local call fills an array. If the call above throws, this line is
+                        // skipped and RoleButton keeps its previous value.
+                        this.alkt.RoleButton = new System.Collections.Generic.List<string>(this.alkt.RoleButtonArrey);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateAddonServiceClient();

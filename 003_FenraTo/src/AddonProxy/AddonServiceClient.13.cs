@@ -24,7 +24,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.BLLGlobaloffset(CurrentUserObj).UpdateHRTEntryDetails(vGlobalOffsetMaster, useraction);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -62,7 +64,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllAutoScheduler(CurrentUserObj).InsertData(lstDetails);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -100,7 +104,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllHirerchymaster(CurrentUserObj).GetHirerchyDetails();
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -138,7 +144,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllHirerchymaster(CurrentUserObj).AddHirerchyMaster(param);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -179,7 +187,10 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllHirerchymaster(CurrentUserObj).GetHierarchyDetails(vRecordnumber, AllRecords, OptionType , out vCount ,out RoleButtonArrey);
+                            RoleButton = new List<string>(RoleButtonArrey);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -217,7 +228,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllHirerchymaster(CurrentUserObj).HierarchyExcelDet(tcSearchKey, tcsubstring);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -255,7 +268,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.BLLFrontEndPreference(CurrentUserObj).SaveData(mTempSetting, UserAction);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -293,7 +308,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.BLLFrontEndPreference(CurrentUserObj).GetFrontendTempData();
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -331,7 +348,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllOnlineOfflineBrokerageSave(CurrentUserObj).getSelectionDetails(out RoleButtonArrey);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -369,7 +388,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getKycDoc(ClientCode, FileType);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -410,7 +431,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getExchfilename(tcExchange, tdTransactiondate, tcFileType, tcBooktypecode, tcBankcode, tcBankfileformat, tnSettlement, out tcFileFormat);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -448,7 +471,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllmutualfundSM(CurrentUserObj).getCanclibank(tcOpt, tnEntireClient, tcStartclientcode, tcEndclientcode, tcClientfilter, FileExt);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -486,7 +511,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllmutualfundSM(CurrentUserObj).getcanaraexport(tcfilename);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -519,7 +546,9 @@ namespace FenraTo.AddonProxy {
                 byte[] mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getSampleFiles(cFileType, cInternalFileFormat);
+                    } else {
                         AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
                         mResult = proxy.getSampleFiles(cFileType, cInternalFileFormat);
                     }
@@ -562,7 +591,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllUserConfig(CurrentUserObj).SendForgetPassword(cUserID, cUserName, cFirmNumber, cEmailID, cMobileNo, cSendingFrom, out vVerificationCode);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -600,7 +631,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllUserConfig(CurrentUserObj).SetUserPassword(cUserID, cUserName, cFirmNumber, cPassword, cVerificationCode);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -643,7 +676,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllmutualfundSM(CurrentUserObj).getdealerrank(vparam, out lcFilename, out tcdealerfile);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -682,7 +717,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllUserConfig(CurrentUserObj).GetFormDefaultParam(cOptionName, nReportCode);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -720,7 +757,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllLDClassLibrary(CurrentUserObj).SaveDefSetting(mParam);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -757,7 +796,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllUserConfig(CurrentUserObj).SendOTP(cUserID, cFirmNumber, cOtpMedium);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
@@ -795,7 +836,9 @@ namespace FenraTo.AddonProxy {
                     try
                     {
                         if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllLDClassLibrary(CurrentUserObj).GetRolesDetails(AddRole, EditRole, DeleteRole);
+                        }
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();

@@ -12,7 +12,42 @@ namespace FenraTo.AddonProxy {
                     
                     System.Exception _Exception = null;
                         try {
-                            if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }else
+                            if (this.TwoTier) {
+                                _Result = new BLL.bllService1(this.CurrentUserObj).Manualposition(tcDatacriteria, 
+                                                                        tcFirmfilter, 
+                                                                        tdPoadate, 
+                                                                        tcFirstexfile, 
+                                                                        tcSecondexfile, 
+                                                                        tcExportdatafor,
+                                                                        tnIgnoresales, 
+                                                                        tnVarmargin, 
+                                                                        tnCreditforsalehaircut, 
+                                                                        tcVersioncontrol, 
+                                                                        tnDeducttodayqty, 
+                                                                        tnStocklogic, 
+                                                                        tnCfshaircut, 
+                                                                        tnIpaddress, 
+                                                                        tnLoginFirm, 
+                                                                        tnSoftwareprovider, 
+                                                                        tnActiveclients,
+                                                                        tnNricfs, 
+                                                                        tnNriclearstocks, 
+                                                                        tnIgnorePoabenefitflag, 
+                                                                        tnIgnoreprovider, 
+                                                                        tnPersonalhaircut, 
+                                                                        tnIncludemarginstock,
+                                                                        tnIgnoreSebimtfmarginstock, 
+                                                                        tnClearstocksfornonpoa, 
+                                                                        tnAboveage, 
+                                                                        tcExchangecode, 
+                                                                        tcBooktypecode, 
+                                                                        tcExchangeoperation,
+                                                                        tnDealermaster, 
+                                                                        tnDealerfrontcode, 
+                                                                        tnIgnoreofferforbuy, 
+                                                                        ref _toGridVal,
+                                                                        tnIgnoreSebimtf);
+                            }else
                             {
                                 var client = ServiceFactory.CreateAddonServiceClient();
                                 _Result = client.Manualposition(tcDatacriteria, 

@@ -43,7 +43,9 @@ namespace FenraTo.AddonProxy
                     // context; otherwise each call opens its own service client, so calls never
                     // share a channel.
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).GetNewVersionNo(vApplicationName, vVersionFolderName, vCurrentVersionNo, DevDllVer, out vVersionZipName, out vNoOfFilesInZip);
+                    }
                     else
                     {
                         // The service proxy lists the out parameters first, while the local
@@ -87,7 +89,9 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        new BLL.bllLDClassLibrary(CurrentUserObj).Logout(cOperator);
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient();
@@ -168,7 +172,27 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The path is a plain concatenation, so FileName must be a bare name
+                        // relative to the download folder, with no leading separator. For example,
+                        // a download path ending in a separator plus "list.dat" gives that
+                        // folder's list.dat.
+                        byte[] convertFileToByteArr = BLL.Compressor.ConvertFileToByteArr(bllBase.getDownloadPath() + FileName);
+                        // The file on disk is stored compressed. It must be uncompressed before
+                        // deserialisation, and the serialiser must yield a List<string>, or the
+                        // 'as' cast gives null.
+                        byte[] uncompressByteArray = BLL.Compressor.getUncompressByteArray(convertFileToByteArr, string.Empty);
+                        List<string> vDocFileList = Serialization.Server.Deserialize(uncompressByteArray) as List<string>;
+                        // The GUID suffix gives each call a distinct zip name, so concurrent
+                        // downloads never overwrite each other's output.
+                        string vPdfZipName = "PdfZip_" + Guid.NewGuid().ToString();
+
+                        if (vDocFileList == null && vDocFileList.Count == 0) return;
+                        BLL.Compressor.createZip(vPdfZipName, vDocFileList.ToArray());
+                        // In two-tier mode the caller receives only the generated zip name, not a
+                        // path.
+                        mResult = vPdfZipName;
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient();
@@ -206,7 +230,9 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllUserConfig(CurrentUserObj).WELTEZASingleSign(Token, WELTEZAFirmNo, WELTEZAFayear);
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient(); mResult = client1.WELTEZASingleSign(Token, WELTEZAFirmNo, WELTEZAFayear);
@@ -242,7 +268,11 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The constant arguments are passed as-is to match the business method's
+                        // signature. Changing them changes what is recorded in two-tier mode only.
+                        new BLL.bllLDClassLibrary(CurrentUserObj).OptionHistory(MainMenu, MenuName, nAspUniqueid, "V", "", "", 0, true, 1);
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient();
@@ -279,7 +309,9 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        new BLL.bllLDClassLibrary(CurrentUserObj).OptionHistoryBase(vMenuName, vState);
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient();
@@ -317,7 +349,9 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).FiletoClszip(mZipFileLocation);
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient(); mResult = client1.FiletoClszip(mZipFileLocation);
@@ -355,7 +389,11 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // If the call throws before assigning them, p_Error and p_Date keep the
+                        // caller's original values in the completion args.
+                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).LD_Payrequest(tcFirmselection, tcFinancialyear, tcCodeSelection, tcPaycategory, tcProducts, tcBranch, tnBranch, tcNBFC, tnIntraday, tnIncludeMargin, tnIgnoreSubBroker, out p_Error, out p_Date);
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient();
@@ -393,7 +431,9 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).PayReqLoad();
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient(); mResult = client1.LD_Payrequest_Loaded();
@@ -430,7 +470,9 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).LD_MELVATORPayProcessDetails();
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient(); mResult = client1.LD_MELVATOR_Payrequest_Loaded();
@@ -466,7 +508,9 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        new BLL.bllLDClassLibrary(CurrentUserObj).DuplicateChequeNo(CashBank, ChequeNo, VoucherNo);
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient();
@@ -503,7 +547,9 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        new BLL.bllLDClassLibrary(CurrentUserObj).DuplClientChqNo(CashBank, ChequeNo, VoucherNo);
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient();
@@ -559,7 +605,11 @@ namespace FenraTo.AddonProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local method name carries a "Bll" suffix while the service operation
+                        // does not; the out parameter order is the same in both.
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).GetFirmDetailsBll(out p_Error, out p_DllVersion, out ReportURI, out ChatURI, out tcBrokerName, out RegAdd1, out RegAdd2, out RegAdd3, out CorrAdd1, out CorrAdd2, out CorrAdd3, out DuplexEnable, out MultiLogin, out NetTCPPort);
+                    }
                     else
                     {
                         AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient(); mResult = client1.GetFirmDetails(out p_Error, out p_DllVersion, out ReportURI, out ChatURI, out tcBrokerName, out RegAdd1, out RegAdd2, out RegAdd3, out CorrAdd1, out CorrAdd2, out CorrAdd3, out DuplexEnable, out MultiLogin, out NetTCPPort);

@@ -13,7 +13,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllLDClassLibrary(this.CurrentUserObj).DownloadFileBll(FileName);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.DownloadFile(FileName);
@@ -38,7 +40,10 @@ namespace FenraTo.AddonProxy {
                 int vCount = 0;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).getCTCLTemplateMasterView(vRecordnumber, AllRecords, tcCalledFor, ref vCount, ref this.RoleButtonArrey);
+                        this.RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetCTCLTemplateMasterRecords(out vCount, out this.RoleButton, vRecordnumber, AllRecords, tcCalledFor);
@@ -62,7 +67,10 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).getCTCLTemplateMasterGrid(InstTempID,InstTempCode, ref this.RoleButtonArrey);
+                        this.RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetCTCLTemplateMasterGrid(out this.RoleButton, InstTempID, InstTempCode);
@@ -86,7 +94,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).getCTCLTemplateInstrumentDet();
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getCTCLTemplateInstrumentDetail();
@@ -110,7 +120,9 @@ namespace FenraTo.AddonProxy {
                 string _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).getCTCLTempMasterSaveData(vMasterGrid, vMasterData, UserAction);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getCTCLTemplateMasterSave(vMasterGrid, vMasterData, UserAction);
@@ -134,7 +146,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).LoadEquateData(Segment,Code, Symbol, Series, InstrumntName, ExpiryDate, OptionType, StrikePriceFrom, StrikePriceTo, DateChange);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.LoadEquateData(Segment, Code, Symbol, Series, InstrumntName, ExpiryDate, OptionType, StrikePriceFrom, StrikePriceTo, DateChange);
@@ -158,7 +172,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).LoadExpiryDate(Segmnet);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.LoadExpiryDate(Segmnet);
@@ -182,7 +198,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).fillBuySell();
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.fillBuySell();
@@ -206,7 +224,9 @@ namespace FenraTo.AddonProxy {
                 string _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).UpdateInstruTempDetails(objInstruTempDetParams);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.UpdateInstruTempDetails(objInstruTempDetParams);
@@ -230,7 +250,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).GetDataValidtion(lnOrderPreference,lcFirstExchange, lcSecondExchange, lcOffsetAc);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetDataValidation(lnOrderPreference,lcFirstExchange, lcSecondExchange, lcOffsetAc);
@@ -255,7 +277,10 @@ namespace FenraTo.AddonProxy {
                 int vCount = 0;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).GetGlobaloffset(vRecordnumber, AllRecords, ref vCount, ref this.RoleButtonArrey);
+                        this.RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetGlobalOffsetMaster(out vCount, out this.RoleButton, vRecordnumber, AllRecords);
@@ -279,7 +304,9 @@ namespace FenraTo.AddonProxy {
                 string _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).UpdateGlobaloffsetMaster(vGlobalOffsetMaster, useraction);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.UpdateGlobalOffsetMaster(vGlobalOffsetMaster, useraction);
@@ -303,7 +330,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).GetGlobalOffsetAccCriteria(searchCriteria);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getGlobalOffsetAccCriteria(searchCriteria);
@@ -327,7 +356,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).getOffSetAccDetails(lcOffsetac, lcSubString);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getOffSetAccDetails(lcOffsetac, lcSubString);
@@ -352,7 +383,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.BLLGlobaloffset(this.CurrentUserObj).getOffsetDrCr();
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetOffSetDrCrDetails();
@@ -378,7 +411,9 @@ namespace FenraTo.AddonProxy {
                 List<Model.SMSSEND> UpdateList = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllSMS(this.CurrentUserObj).bllSMSSENDZIP(ReportCode, FileName,ref UpdateList, ref Errorlist, null);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.SendSMS(out UpdateList, out Errorlist, ReportCode, FileName);
@@ -402,7 +437,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllWriteOffBal(this.CurrentUserObj).getWritoffBal();
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getWritoffBal();
@@ -427,7 +464,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile OutputDatFile = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllWriteOffBal(this.CurrentUserObj).ExProcWriteOff(vGetWriteOffExProcExeParm, icfiledirectoryPath, nchkFilegen, FileName, ref OutputDatFile);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.ExProcWriteOff(out OutputDatFile, vGetWriteOffExProcExeParm, icfiledirectoryPath, nchkFilegen, FileName);
@@ -451,7 +490,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllLDClassLibrary(this.CurrentUserObj).getClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.getClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
@@ -475,7 +516,9 @@ namespace FenraTo.AddonProxy {
                 Model.clsZipFile _result = null;
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (OBJ.TwoTier) {
+                        _result = new BLL.bllOffsetDrCr(this.CurrentUserObj).getOffsetDrCrDetails(OptionName);
+                    }
                     else {
                         AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
                         _result = client.GetOffSetDetails(OptionName);

@@ -36,7 +36,13 @@ namespace FenraTo.DayToDayProxy {
                     // TwoTier calls the business layer in-process with the current user. Otherwise
                     // a fresh service client is created for this call. Both paths must fill the
                     // same completion fields so Raise does not care which tier ran.
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // The business layer takes the details as ref parameters after the inputs
+                        // and needs a trailing empty string. The service contract returns them as
+                        // out parameters placed before the inputs, so the argument order differs
+                        // between the two branches.
+                        completion.mResult = new BLL.bllCashBankPayDetails(Client.CurrentUserObj).getCashBankEdit(vVoucherNO, Mode, tcFinyear, ref completion.vCBDetail, ref completion.ContraDetail, ref completion.CheckerMaker, "");
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -106,7 +112,11 @@ namespace FenraTo.DayToDayProxy {
                 // carries only mResult.
                 lnCloseBal = 0;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // The business-layer overload takes only the client code. The service
+                        // overload also takes the closing-balance reference.
+                        completion.mResult = new BLL.bllCashBankPayDetails(Client.CurrentUserObj).Personalbalance(vClientCode);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -158,7 +168,9 @@ namespace FenraTo.DayToDayProxy {
                 // reading the result.
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllCashBankPayDetails(Client.CurrentUserObj).CashBankProcedure(vCashBankParam);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -204,7 +216,11 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // The journal procedure lives on bllCashBankPayDetails, the same business
+                        // class used for cash/bank vouchers.
+                        completion.mResult = new BLL.bllCashBankPayDetails(Client.CurrentUserObj).JournalProcedure(vJournalParam);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -259,7 +275,12 @@ namespace FenraTo.DayToDayProxy {
                 // than null.
                 completion.vJVDetail = string.Empty;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // The business layer takes vJVDetail by ref as its last argument. The
+                        // service returns it as the first, out, argument. Keep the other four
+                        // arguments in the same order in both branches.
+                        completion.mResult = new BLL.bllCashBankPayDetails(Client.CurrentUserObj).getJournalEdit(vVoucherNO, Mode, InvoiceNo, tcFinyear, ref completion.vJVDetail);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -331,7 +352,12 @@ namespace FenraTo.DayToDayProxy {
                 completion.AccBankDet = string.Empty;
                 completion.GSTDet = string.Empty;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // p_msg is passed by ref in both tiers, and lcCode, AccBankDet and GSTDet
+                        // are filled by the check. The remaining flags are passed through
+                        // unchanged.
+                        completion.mResult = new BLL.bllCashBankPayDetails(Client.CurrentUserObj).fnVoucherClientValidate(p_str, ref p_msg, ref completion.lcCode, ref completion.AccBankDet, ref completion.GSTDet, VouIncFirst, Mode, ApplyGST, ServiceSate);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -392,7 +418,11 @@ namespace FenraTo.DayToDayProxy {
                 // which looks like a zero balance unless the handler checks the exception first.
                 completion.mResult = 0D;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // The business method is spelt showCash and the service method showcash.
+                        // Both take only the cash/bank code.
+                        completion.mResult = new BLL.bllCashBankPayDetails(Client.CurrentUserObj).showCash(tcCashbankcode);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -445,7 +475,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.DayToDay.Demat_Stock_Transfer.bllCustodialTradesPOARequest(Client.CurrentUserObj).CheckLedgerBalance(cClientCode, IsCheckLedgerBalance, cOptionType);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -488,7 +520,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.DayToDay.Demat_Stock_Transfer.bllCustodialTradesPOARequest(Client.CurrentUserObj).GetNonPOABlockFunds();
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -534,7 +568,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.balLiquidation(Client.CurrentUserObj).GetFooterDetail(lcLayoutCode);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -580,7 +616,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.balLiquidation(Client.CurrentUserObj).SaveFooterDetail(LiquidationSC);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -626,7 +664,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.balLiquidation(Client.CurrentUserObj).UpdateFooterDetail(LiquidationSC);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -670,7 +710,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.balLiquidation(Client.CurrentUserObj).GetLayoutName();
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -716,7 +758,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.balLiquidation(Client.CurrentUserObj).DeleteFooterDetail(lcLayoutCode);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -761,7 +805,11 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // The business method is bllBenChargesFill and the service method is
+                        // FillBeneficaryCharges. Both take only pOptionName.
+                        completion.mResult = new BLL.bllBeneficaryCharges(Client.CurrentUserObj).bllBenChargesFill(pOptionName);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -809,7 +857,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        completion.mResult = new BLL.bllBeneficaryCharges(Client.CurrentUserObj).BookTypeCode(ExchCode, FirmNumber);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -860,7 +910,11 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // Both tiers take the same four arguments in the same order: exchange/book
+                        // type/settlement string, angle selection, option name, transaction date.
+                        completion.mResult = new BLL.bllNoDeliveryMarking(Client.CurrentUserObj).NoDelGridData(ExchBookTypeSettle, tnAngleSelection, tcOptionName, vTransactionDate);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -908,7 +962,11 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // The business method is named UpdateDelMark and the service method
+                        // UpdateDelMarking. NoDelivery comes before tcOptionName in both.
+                        completion.mResult = new BLL.bllNoDeliveryMarking(Client.CurrentUserObj).UpdateDelMark(NoDelivery, tcOptionName);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -960,7 +1018,11 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // The business method is getClientlisttable and the service method
+                        // GetCllistTable. The four arguments keep the same order in both.
+                        completion.mResult = new BLL.bllTransactionDeletion(Client.CurrentUserObj).getClientlisttable(tcCashstring, tcFostring, CalledFrom, lcFilter);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -1026,7 +1088,13 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // Eleven arguments are passed by position to both tiers. Adding or
+                        // reordering one means changing both calls, or filters will land in the
+                        // wrong parameter without a compile error wherever adjacent parameters
+                        // share a type.
+                        completion.mResult = new BLL.bllTransactionDeletion(Client.CurrentUserObj).getTransactionData(Cashsettlementfilter, Fosettlementfilter, tdStartdate, Clientfilter, Scripfilter, tnInstitutionalmarker, Transactiontype, Excashsettlementfilter, ExFosettlementfilter, tchecklockstatus, tcTradesource);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();
@@ -1072,7 +1140,11 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Client.TwoTier) {
+                        // The business method is setDelteFileName and the service method
+                        // SetDeleteTransaction. Both take only lcFileName.
+                        completion.mResult = new BLL.bllTransactionDeletion(Client.CurrentUserObj).setDelteFileName(lcFileName);
+                    }
                     else {
                         DayToDayService ldClient;
                          ldClient = ServiceFactory.CreateDayToDayClient();

@@ -35,7 +35,9 @@ namespace FenraTo.DayToDayProxy
                     // service. Both branches must pass the same arguments in the same order, or
                     // the two modes will give different results.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBenToClient(CurrentUserObj).bentoclimarginformula(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatacriteria, tcFirmnumber, tnBalancemargin, tnProductgroup, tnLoginfirm, tcSeries, tnClitypeusd, tnProdtypeusd, tnBdrcodeusd, tnClicatusd, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tnIncludemargin, tdCommoditydate, tcComFirmnumber, tnSchemeper, tnDelayedpaycharges, tnDpcharges, tdDpstartdate, tdDpenddate, tnBentopoolcharge, tnIntercharge, tnOffmarket, tdMarketdate, tnInpercentage, tnBothside, tnPerscriponlyonce, tcDematfilter, tnIgnoremaxlogic, tnExcludepoa, tcXmlFile, tcReqXmlfile, tlRequested, ExcelFileName, tnSpanchargecode, tnFuturereceipt, tnExcludeSuspendedscrip, tdSpandate, tnIgnorePoabenefitflag, tnTransfermodeclearance, tnIgnorecusaaccount, tnage, tnIgnorePOAValuation, tnDeducttodayqty, tdPoadate, tnIgnoreFundedstocks, tnExcludeSebimtfledgerbalance);
+                    }
                     else
                     {
                         // A new service client is created for each call and is not closed or
@@ -82,7 +84,9 @@ namespace FenraTo.DayToDayProxy
                     // In two-tier mode, bllBenToClient runs locally with the current user object.
                     // The parameter order must match the remote bentocliformula call below.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBenToClient(CurrentUserObj).bentocliformula(tdFinupto, tnIncludefobal, tdEffectivedate, tnIgnorefirmnumber, tnProductselection, tnProductcode, tnClearbalance, tdHoldingupto, tnHaircut, tdPoadate, tdPayoutdate, tcXmlFile, tcReqXmlfile, tcDematdetails, tnIgnorevalfactor, tnIgnoreamount, tnStockholddr, tcFirmFilter, tlRequested, ExcelFileName, tnExcludeMutualfund, tnPoaEffectivedate, tdPoaEffectivedate, tnIncludemargin, tnIncludecollateral, tnAddPurchasehaircut, tnExcludespanfortimes, tnOnlyFinance, tnIgnorepursales, tnValfactorfirst, tnTransfermodeclearance, tdSpandate, tnCusaccount, lcOptionName, tnAscendingorder, tnchkExcludeSEBIMTFLedger, tnIncludecashmargin);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -120,7 +124,9 @@ namespace FenraTo.DayToDayProxy
                 {
                     // Local and remote calls take the same twelve arguments in the same order.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBenToClient(CurrentUserObj).bentocliinsert(tcExchcode, tcBooktypecode, tnSettlement, tdExecutiondate, tcReasonfortransfer, tdTransferdate, tcXmlFile, tnMarformula, tcOption, tdTodaydate, tlGeneratepledgerequest, tlGenerateonlyotp);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -156,7 +162,11 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local business method returns the file name through a ref argument
+                        // placed in the middle of its list, after tnPoaAccounttransfer.
+                        mResult = new BLL.bllAutoBeneficiary(CurrentUserObj).Autobentransfer(tnDatasessionid, tcExchangecode, tcBooktypecode, tnSettlement, tnAngleselection, tdEffectivedate, tdFinupto, tnIgnoreamount, tcDematsettlementfilter, tcBackend, tnDisplayledgerbalances, tnClearbalance, tnIgnorefirmnumber, tcFirmfilter, tnIncludefobal, tcBranchFilter, tcDematdetails, tnIncludemargin, tcCashsettlementfilter, ExcelFileName, tnPoaAccounttransfer, ref vXmlFileName, tnSipformula, tcBranchxmlfile, tnHoldLasclient, _SelSettle, tnTransfermodeclearance, tnPledgetransfer, tlIgnoreOtpMtfstatus);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -197,7 +207,9 @@ namespace FenraTo.DayToDayProxy
                     // Both branches pass the same argument list; a change to one must be mirrored
                     // in the other.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllAutoBeneficiary(CurrentUserObj).Autobenformula(tnDatasessionid, tnAngleselection, tdTransactiondate, tdEffectivedate, tdFinupto, tnIgnoreamount, tcDematsettlementfilter, tcBackend, tnDisplayledgerbalances, tnClearbalance, tnIgnorefirmnumber, tcFirmfilter, tnIncludefobal, tcBranchFilter, tcDematdetails, tnIncludemargin, tcCashsettlementfilter, ExcelFileName, tcXmlFile, tnIgnorePartialdelivery, tnPoaEffectivedate, tdPoaEffectivedate, tnHaircut, tnIgnorevalfactor, StockValue, tdPoadate, tnAddPurchasehaircut, tnIgnoreOspurchases, tnOssalesper, tnIgnorePoaamount, tdSpandate, tnTransfermodeclearance, tnAdditionalfinper, tnAdditionalspanper, tnIgnoreSebiMTF, tnPoaaccounttransfer, tnIncludecashmargin);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -232,7 +244,9 @@ namespace FenraTo.DayToDayProxy
                     // The local path goes through bllAutoBeneficiary and the remote path through
                     // SaveAutobentransfer, with identical arguments.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllAutoBeneficiary(CurrentUserObj).SaveAutobentransfer(tcXmlFilename, tdTransactiondate, ExchBooktypeFilter, tnPledgetransfer, tcPledgeedpcode, tcPledgeedpid, tcEntrydoneat, tnPoaaccounttransfer);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -264,7 +278,12 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Locally this calls getExchangeBookTypeDetails on bllSettelmentClose,
+                        // while remotely it calls getSettlementClose. The two names differ, but
+                        // both fill the same result slot.
+                        mResult = new BLL.bllSettelmentClose(CurrentUserObj).getExchangeBookTypeDetails();
+                    }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -299,7 +318,11 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local method returns the export file through ref; the remote proxy
+                        // below uses out.
+                        mResult = new BLL.bllSettelmentClose(CurrentUserObj).getSettlement(o, ref tcExportfile);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -333,7 +356,11 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local call returns nothing directly; both values come back through
+                        // ref parameters.
+                        new BLL.bllCashBankPayDetails(CurrentUserObj).getLastChqNoWithDRCR(AccountCode, SeriesCode, ref LastChqNo, ref BankBalance);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -374,7 +401,10 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Locally the four extra values come back through trailing ref arguments.
+                        mResult = new BLL.bllCashBankPayDetails(CurrentUserObj).getCashBankPayDetails(vOpt, Mode, ref vCBDetail, ref AllowSplJv, ref BankBalance, ref DefBranch);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();
@@ -408,7 +438,11 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local path uses bllSearchDetails.CashBankPay, and the remote path
+                        // uses CashBankPaySearch, with the same two arguments.
+                        mResult = new BLL.bllSearchDetails(CurrentUserObj).CashBankPay(vFilter, vBranchCode);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateDayToDayClient();

@@ -37,7 +37,9 @@ namespace FenraTo.DayToDayProxy {
                     // here against CurrentUserObj and runs in this process. Otherwise a fresh
                     // service proxy comes from ServiceFactory. Both paths must return the same
                     // type, because mResult is typed once for both.
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).getBrTrnClientlisttable(tcCashstring, tcFostring, CalledFrom, tcOption, tdTransactiondate, lcFilter, tnRecalculatebrokerage, loRow);
+                    }
                     else {
                         // A new proxy is created for every call, so this instance's own channel is
                         // never shared across worker threads. The proxy created here is not closed
@@ -105,7 +107,9 @@ namespace FenraTo.DayToDayProxy {
                 try {
                     // In two-tier mode this uses the same business class as the brokerage-transfer
                     // calls, bllAutoBrTransTransfer.
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).CheckActiveInactiveClients(Clientcode, Calledfrom);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.CheckActiveInactiveClients(Clientcode, Calledfrom);
@@ -163,7 +167,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).getTransactionDataforBrTransfer(tcCashsettlementfilter, tcFosettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcTerminalfilter, tnInstitutionalmarker, tcProductfilter, tcTransactiontype, tcTerminalcodefilter, tchecklockstatus, tcTradenumber, tcTradesource, tcCpCode);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         // The argument order here has to match the business-layer call above
@@ -212,7 +218,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).fngetclientnetrate(lcFileName, ReplaceCode, ReplaceProdcutCode, OptionName);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.getclientnetrate(lcFileName, ReplaceCode, ReplaceProdcutCode, OptionName);
@@ -254,7 +262,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).setClienttradesforbrtrf(lcFileName);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.Clientradesforbrtrf(lcFileName);
@@ -304,7 +314,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).UpdateClDailytranedit(tcExchcode, tcBooktypecode, tnSettlement, tcXmlfile, tcTrantype, tcClearexchcode, tcClearbooktypecode, tnClearsettlement);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.UpdateClDailytranedit(tcExchcode, tcBooktypecode, tnSettlement, tcXmlfile, tcTrantype, tcClearexchcode, tcClearbooktypecode, tnClearsettlement);
@@ -351,7 +363,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).UpdateOfsTrftran(mList, tcXmlfile, tcClientcode, tcScripcode, tdTrandate);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.UpdateOfsTrftran(mList, tcXmlfile, tcClientcode, tcScripcode, tdTrandate);
@@ -398,7 +412,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoBrTransTransfer(client.CurrentUserObj).getOFSTrntrfdet(mList, tdTransactiondate, tcClientcode, tcScripcode, tcBuysell, tcAllocationmethod);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.getOFSTrntrfdet(mList, tdTransactiondate, tcClientcode, tcScripcode, tcBuysell, tcAllocationmethod);
@@ -444,7 +460,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).getClientlisttable(tcCashstring, tcFostring, CalledFrom, lcFilter, OptionType);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.GetDematShareClientList(tcCashstring, tcFostring, CalledFrom, lcFilter, OptionType);
@@ -496,7 +514,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).getDematTransactionData(tcDematsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcMethod, tcTrantype, tcDepository, tcExcashsettlementfilter, tchecklockstatus, Option);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.GetDematTransactionforDelete(tcDematsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcMethod, tcTrantype, tcDepository, tcExcashsettlementfilter, tchecklockstatus, Option);
@@ -541,7 +561,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).setDelteFileName(lcFileName, tdTransactionDate, tcClientCode, tcScripCode);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.DeleteDematShareDeltionFile(lcFileName, tdTransactionDate, tcClientCode, tcScripCode);
@@ -587,7 +609,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).getPhysicalSharesForDelete(tcPhysicalsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.getPhysicalSharesForDelete(tcPhysicalsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter);
@@ -632,7 +656,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).setPhysicaltradesfordelete(tcXmlFilename, tdTransactionDate, tcClientCode, tcScripCode);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.setPhysicaltradesfordelete(tcXmlFilename, tdTransactionDate, tcClientCode, tcScripCode);
@@ -675,7 +701,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).CheckSettlementLockForDelete(tcSettlementfilter);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.CheckSettleLock(tcSettlementfilter);
@@ -717,7 +745,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDematshareInOutEdit(client.CurrentUserObj).getDematShareEditionDet(param);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.getDematShareEditionDet(param);
@@ -759,7 +789,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDematshareInOutEdit(client.CurrentUserObj).getDematShareEditionDetZoom(listDematEditition);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.getDematShareEditionDetZoom(listDematEditition);
@@ -805,7 +837,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDematshareInOutEdit(client.CurrentUserObj).SaveDematShareEditionDet(listDematEdititionparam, listDematEditition, param, listdeleteditems);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.SaveDematShareEditionDet(listDematEdititionparam, listDematEditition, param, listdeleteditems);
@@ -850,7 +884,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllAutoDematModification(client.CurrentUserObj).getAutoDematModiCllist(tcCashstring, tcFostring, CalledFrom, lcFilter);
+                    }
                     else {
                         proxy = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = proxy.AutoDematCllist(tcCashstring, tcFostring, CalledFrom, lcFilter);

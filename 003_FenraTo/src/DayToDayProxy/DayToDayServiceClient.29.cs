@@ -23,7 +23,7 @@ namespace FenraTo.DayToDayProxy
                     // Both branches fill the same result, so the handler cannot tell which path
                     // produced it.
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllAutoDematModification(CurrentUserObj).DirectClientDetails(tcClientCode, tcDircCode);
                     else {
                         // A fresh service client is created for each call, so no proxy state is
                         // shared between concurrent requests.
@@ -56,7 +56,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllAutoDematModification(CurrentUserObj).getParticularClientDetails(vAngle, vClientCode);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.getParticularClientDetails(vAngle, vClientCode);
@@ -79,7 +79,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllAutoDematModification(CurrentUserObj).getAutoDemattradesforedit(tcDematsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcMethod, tcTrantype, tcDepository, tcExcashsettlementfilter, tchecklockstatus);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.GetAutoDematTransModification(tcDematsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcMethod, tcTrantype, tcDepository, tcExcashsettlementfilter, tchecklockstatus);
@@ -102,7 +102,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllIntraDayPayout(CurrentUserObj).GetIntraDayPayRelease(tcClientcode, tcFormStatus);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.getIntraDayPayout(tcClientcode, tcFormStatus);
@@ -129,7 +129,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllAutoDematModification(CurrentUserObj).setClienttradesforModi(lcFileName, lcDematOptionType, lcDematTransactionType, tdTransactionDate, tcClientCode, tcScripCode);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.setClientradesforModi(lcFileName, lcDematOptionType, lcDematTransactionType, tdTransactionDate, tcClientCode, tcScripCode);
@@ -157,7 +157,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllInstitutionalsumm(CurrentUserObj).Getcustmrkup(tcClientfilter, tdTransactiondate, tcCashclientfilter, tcTrantype);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.GetCustmrkupsum(tcClientfilter, tdTransactiondate, tcCashclientfilter, tcTrantype);
@@ -184,7 +184,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllInstitutionalsumm(CurrentUserObj).UpdtCustMrksum(tcFilename, tcSaudaType, TdTrandate);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.UpdateCustmrkup(tcFilename, tcSaudaType, TdTrandate);
@@ -213,7 +213,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllInstitutionalsumm(CurrentUserObj).GetContractCancel(mcontractCancelled, tnZoomMenuUniqueID);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.GetContractCancelled(mcontractCancelled, tnZoomMenuUniqueID);
@@ -240,7 +240,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllInstitutionalsumm(CurrentUserObj).GetFilepath(tcfinancialyear);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.Getfilepathname(tcfinancialyear);
@@ -263,7 +263,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllAutoDematModification(CurrentUserObj).DpCodedpIDDepository(tcClientCode, tcDpCode);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.getDpCodeIDDep(tcClientCode, tcDpCode);
@@ -290,7 +290,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllPaymentDetail(CurrentUserObj).UpdateChangePay(cFileName);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.LDImport_PaymentRequest(cFileName);
@@ -313,7 +313,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllPaymentDetail(CurrentUserObj).GetPaymentrelease(tcClientcode, tcPannumber, tcFormStatus);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.getPaymentRequest(tcClientcode, tcPannumber, tcFormStatus);
@@ -340,7 +340,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllPaymentDetail(CurrentUserObj).PaymentReq_Save(_XmlDocument,tcEntryDoneAt, tcRequestedBy, UserAction, OptionCalled);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.SetPaymentRequest_Save(_XmlDocument, tcEntryDoneAt, tcRequestedBy, UserAction,OptionCalled);
@@ -368,7 +368,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllPaymentDetail(CurrentUserObj).GetClientDebarred(tcClientcode, ref ReplyMessage);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         // The remote call returns the reply flag through out, and the local call
@@ -400,7 +400,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllPaymentDetail(CurrentUserObj).getGridData(FrmDate, ToDate, PendingStatus, tcMainString, ExcelName, tnEntirerefno, tcReferencenumber, tcClientcode);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.LDGridData(FrmDate, ToDate, PendingStatus, tcMainString, ExcelName, tnEntirerefno, tcReferencenumber, tcClientcode);
@@ -423,7 +423,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllPaymentDetail(CurrentUserObj).UpdateQuery(tcClientCode);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.LDUpdateQuery(tcClientCode);
@@ -449,7 +449,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllPaymentDetail(CurrentUserObj).SavePendingtoInProcess();
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.LDSave_PaymentPenToInProc();
@@ -476,7 +476,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllIntraDayPayout(CurrentUserObj).GetBankChqDetails();
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.GetCalloutDetails();
@@ -499,7 +499,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllIntraDayPayout(CurrentUserObj).GetIntraDayVerification();
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.getIntraDayVerification();
@@ -526,7 +526,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllIntraDayPayout(CurrentUserObj).IntraDaySave(_XmlDocument, ref tnBatchNo);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         // The remote out parameter and the local ref parameter both write to
@@ -560,7 +560,7 @@ namespace FenraTo.DayToDayProxy
                 try {
                     DayToDayServiceClient service;
                     if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllIntraDayPayout(CurrentUserObj).ProcessFilePayImport(FileName, tdVoucherDate, tcExchangeCode, ref Directrypath);
                     else {
                         service = ServiceFactory.CreateDayToDayClient();
                         mResult = service.getIntraDayFilePayOut(out Directrypath, FileName, tdVoucherDate, tcExchangeCode);

@@ -23,7 +23,9 @@ namespace FenraTo.DayToDayProxy {
                     // differently spelled methods (GetFirmbehaviour here, GetfirmBehaviour
                     // remotely), so renaming one side does not rename the other.
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).GetFirmbehaviour();
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -69,7 +71,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).GetBatch();
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -106,7 +110,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).GetInstnetrate(tcExchangecode, tcBooktypecode, tcNewClientCode, tcScripCode, tcBuySell, tnMarket, tnQuantity, tdtrandate, tnProduct);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -142,7 +148,9 @@ namespace FenraTo.DayToDayProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getClientlist();
+                        }
                         else
                         {
                             DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -178,7 +186,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).Checkinstclient(tcclientcode, tcExch, tcFamilyfilter);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -215,7 +225,12 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The argument order here must stay identical to the remote call below.
+                        // Both lists are long and positional, so a swapped int flag would compile
+                        // silently.
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getInstitutionalsumm(tcExchangecode, tcBooktype, tnSettlement, tcClientfilter, tdTransactiondate, tnPrintbouncecontract, tnOnlyfailures, tlContbillcombile, tcExchoperation, tcScripfilter, tnSortorder, tnEntirecontract, tnstartcontractno, tnendcontractno, tnIgnoresubbrok, tnIgnoreeconfirmation, tnIgnorefamily, tcSaudatype, tcOptionname, tnTurnoverautorein, tnRunTurnbrokonrefresh, tcBooktypecode, tnManualoverride);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -251,7 +266,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getinstfamily(tcExchgroupvallan, tdTransactiondate, tcFamily, lcOption, lcClientlistoption);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -291,7 +308,11 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Twenty-four positional arguments. The order must match ExecuteInstupdate
+                        // on the service contract exactly.
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExProcDataUpdation(tcfilename, tcExchcode, tcgroupcode, tnvallan, tdSaudadate, tcScripcode, tcScripname, tcBuysell, tcSaudatype, tcOperation, tnProduct, tnSubProduct, tcOldClientid, tnBlockdeal, tnAllturnbrokY, mCashrestlist, tbCashsegment, tnOldinstmrk, tbRunTurnoverBrokerage, tbTurnAutoreinitialize, tcClearexchcode, tcClearbooktypecode, tcClearbooktype, tnClearvallan);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -328,7 +349,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExProcCashTurnbrok(tcExchcode, tcBooktype, tcBooktypecode, tnVallan, tdTrandate, tnOptionpremiumcheck, tnIgnorecustodiantrad, tnManualoverride, tnOnlyInst, tnOnlyFamily, tcStartfamily, tnOnlyClient, tcStartClient, tnOnlyScrip, tcStartscrip, tnInstitutionalmarket, tcOptionType);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -364,7 +387,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExProcinstunmark(mTradeList);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -400,7 +425,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExProcCashRestoremarket(tcExchcode, tcBooktype, tcBooktypecode, tnVallan, tcClientcode, tcScripcode, tcBuySell, tninstitutionlot, tninstitutionmarker, tnBlockdeal, tcOptionType);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -437,7 +464,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExecuteProcFoRestoremarket(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tcBuySell, tninstitutionmarker, tnStrikePrice, tcOptiontype);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -479,7 +508,12 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The BLL takes the two out parameters in the middle of its list, after
+                        // tcResponsefile. The remote proxy takes them first. Each call site must
+                        // follow its own callee's order.
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getBse6a7afile(tcExchangecode, tcBooktypecode, tnSettlement, tdtrandate, tcExchangeOperation, tcOddlotbooktypecode, tnOddlotsettlement, tcResponsefile, out tcBSE6a7afile, out vFileDetail, IsZoomCall, tcZoomMenuDetails, tcT1booktypecode, tnT1Settlement, tcOddlotT1booktypecode, tnT1OddlotSettlement);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -519,7 +553,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getorderandtrade(tcExchangecode, tcBooktypecode, tnSettlement, tcClientCode, tcScripCode, tnBlockdeal, tnInstMark, tcBuySell, tnStrikeprice, tcOptiontype, tbCashSegment, tcMenuOptiontype, tnProductcode);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -558,7 +594,12 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The BLL takes the out parameter second to last, before tnProductcode.
+                        // The remote proxy takes it first. Keep both call sites aligned with their
+                        // own signatures when parameters change.
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getorderwisedet(tcExchangecode, tcBooktypecode, tnSettlement, tcClientCode, tcScripCode, tnBlockdeal, tnInstitutionallot, tcBuySell, tnStrikeprice, tcOptiontype, tbCashSegment, tcMenuOptiontype, out tcXMLFileName, tnProductcode);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();

@@ -15,7 +15,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.amch.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.amch.TwoTier) {
+						completion.mResult = new BLL.bllInstitutionalsumm(this.amch.CurrentUserObj).getCumuClienttraddet(this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tcClientCode, this.tcScripCode, this.tnBlockdeal, this.tnInstmark, this.tcBuySell, this.tnStrikeprice, this.tcOptiontype, this.tbCashSegment, this.tcMenuOptiontype, this.tnProductcode);
+					} else {
 						// A fresh service client is created for every run and is not shared with
 						// the client that raises the event.
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -94,7 +96,11 @@ namespace FenraTo.DayToDayProxy
 				// string.Empty rather than null. The remote branch overwrites it through out.
 				completion.lcXmlFile = string.Empty;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						// The XML file name comes back through the ref argument, not through the
+						// return value. Raise reports it as the second result.
+						completion.mResult = new BLL.bllInstitutionalsumm(this.Client.CurrentUserObj).ExContractPrint(this._ListContract, this.tdTrandate, this.tnInstrateupdate, this.tcOutput, this.tnIgnoresubbroker, this.tnIgnoreeconfirm, this.tnIgnoreFamily, this.tcScripfilter, this.tnPrintbouncedcontract, this.tcClientfilter, this.tnOnlyfailures, this.tnSortorder, this.tnNewFormat, this.tnUseStrikeprice, this.tcOptionname, ref completion.lcXmlFile, this.tblasttradedt, this.tnNoofCopies, this.tnGSTContract, this.tcBuysellindicator, this.tnEnableclearcorp, this.tnentireproduct, this.tnproductcode);
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						// The service proxy puts the out parameter first, while the business layer
 						// takes the matching ref argument in the middle of the list. Each branch
@@ -160,7 +166,12 @@ namespace FenraTo.DayToDayProxy
 				completion.tcNSDLfilename = null;
 				completion.tcNSEITfilename = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						// The three provider counts and file names are returned through ref
+						// arguments in FT, NSDL, NSEIT order. That same order must hold in the
+						// event args array.
+						completion.mResult = new BLL.bllInstitutionalsumm(this.Client.CurrentUserObj).GetSTClient(this.tcCashsettlementfilter, this.tcExCashsettlementfilter, this.tcClientfilter, this.tdTransactiondate, this.tcFileformat, this.tnBatchno, this.tcExportforprovider, this.tcfilepathforFT, this.tcfilepathforNSDL, this.tcfilepathforNSEIT, this.tbCashsegment, this.mlist, ref completion.tnFTcount, ref completion.tnNSDLcount, ref completion.tnNSEITcount, ref completion.tcFTfilename, ref completion.tcNSDLfilename, ref completion.tcNSEITfilename, this.tnSinglestp, this.tnNewformat);
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						// In the remote call the six out values come first, in the same FT, NSDL,
 						// NSEIT order as the ref arguments of the in-process call.
@@ -218,7 +229,9 @@ namespace FenraTo.DayToDayProxy
 				completion.tcBlockOmgeo = string.Empty;
 				completion.vFileDetail = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllInstitutionalsumm(this.Client.CurrentUserObj).getBlockOmgeoCl(this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdtrandate, this.tcExchangeOperation, ref completion.tcBlockOmgeo, ref completion.vFileDetail, this.tnBlockfile, this.tnMenuUniqueID, this.tcCashsettlementfilter);
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.GetBlockOmgeo(out completion.tcBlockOmgeo, out completion.vFileDetail, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdtrandate, this.tcExchangeOperation, this.tnBlockfile, this.tnMenuUniqueID, this.tcCashsettlementfilter);
 					}
@@ -260,7 +273,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllInstitutionalsumm(this.Client.CurrentUserObj).GetOmgeoBreak(this.tcExchangecode, this.tcBookType, this.tcBooktypecode, this.tnSettlement, this.TdTrandate, this.tcFilename);
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.GetOmgeoBreakup(this.tcExchangecode, this.tcBookType, this.tcBooktypecode, this.tnSettlement, this.TdTrandate, this.tcFilename);
 					}
@@ -294,7 +309,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllInstitutionalsumm(this.Client.CurrentUserObj).GetOmgeolevelrecdetails(this.tcMainstring);
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.GetOmgeoLevelrecdet(this.tcMainstring);
 					}
@@ -327,7 +344,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllInstitutionalsumm(this.Client.CurrentUserObj).Getdefaultdownload();
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.getdefaultdownload();
 					}
@@ -362,7 +381,12 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						// The in-process result is copied into a new List<string>, so the event
+						// always carries a List<string> no matter what sequence type the business
+						// layer returns.
+						completion.mResult = new System.Collections.Generic.List<string>(new BLL.bllInstitutionalsumm(this.Client.CurrentUserObj).getCheckrole(this.tcInstrole, this.tcContractrole));
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.RoleCheck(this.tcInstrole, this.tcContractrole);
 					}
@@ -396,7 +420,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllInstitutionalsumm(this.Client.CurrentUserObj).getGstvalues(this.tcClientcode);
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.getGstvalues(this.tcClientcode);
 					}
@@ -429,7 +455,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllSubScrpChg(this.Client.CurrentUserObj).FillSubscriptionCharges();
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.FillSubscriptionCharges();
 					}
@@ -462,7 +490,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllSubScrpChg(this.Client.CurrentUserObj).getlookup();
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.getlookup();
 					}
@@ -514,7 +544,9 @@ namespace FenraTo.DayToDayProxy
 				// output file name is reported as the second result.
 				completion.tcOutputfile = string.Empty;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllSubScrpChg(this.Client.CurrentUserObj).GetSubScrpCharge(this.tdTransactiondate, this.tnDatasessionid, this.tcFilepath, this.tcSeriescode, this.tcSeriestag, this.tcExchcode, this.tcNarrationline1, this.tcNarrationline2, this.tcNarrationline3, this.tcNarrationline4, this.tcSpecialjv, this.tcOffsetaccount, this.tdJournaldate, this.tcSpecialbooktypecode, this.tnSpecialvallan, ref completion.tcOutputfile, this.tcChargesfilter);
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						// The out file name is the first argument of the proxy call, but the ref
 						// argument comes second to last in the business layer call.
@@ -550,7 +582,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.balLiquidation(this.Client.CurrentUserObj).GetLiqLayoutDetail();
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.GetLiqLayoutDetail();
 					}
@@ -586,7 +620,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllPaymentDeterminationReport(this.Client.CurrentUserObj).PaymentDeterminationDetails();
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.PaymentDeterminationDetails();
 					}
@@ -620,7 +656,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllPaymentDeterminationReport(this.Client.CurrentUserObj).getLastChqNo(this.lotrfBank);
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.getLastChqNo(this.lotrfBank);
 					}
@@ -657,7 +695,9 @@ namespace FenraTo.DayToDayProxy
 				completion._Exception = null;
 				completion.mResult = null;
 				try {
-					if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+					if (this.Client.TwoTier) {
+						completion.mResult = new BLL.bllPaymentDeterminationReport(this.Client.CurrentUserObj).getRTGSLastCheqNo();
+					} else {
 						DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
 						completion.mResult = client.getRTGSLastCheqNo();
 					}

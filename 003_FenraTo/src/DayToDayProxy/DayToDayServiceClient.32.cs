@@ -112,7 +112,13 @@ namespace FenraTo.DayToDayProxy {
                     // When TwoTier is set, the business layer is called in-process under the
                     // owner's current user. Otherwise a new remote client is made for this request
                     // alone.
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        // The argument order must match the business-layer signature exactly. Many
+                        // neighbouring parameters share a type (int, double, DateTime, string), so
+                        // swapping two of them still compiles but passes wrong values. The same
+                        // order is repeated in the remote call below.
+                        completion.mResult = new BLL.bllPaymentDeterminationReport(Owner.CurrentUserObj).Paytoreleasenormal(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatacriteria, tcFirmnumber, tnBalancemargin, tnProductgroup, tnLoginfirm, tcSeries, tnClitypeusd, tnProdtypeusd, tnBdrcodeusd, tnClicatusd, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tnIncludemargin, tdCommoditydate, tcComFirmnumber, tnSchemeper, tnDelayedpaycharges, tnDpcharges, tdDpstartdate, tdDpenddate, tnBentopoolcharge, tnIntercharge, tnOffmarket, tdMarketdate, tnInpercentage, tnBothside, tnPerscriponlyonce, tcDematfilter, tnIgnoremaxlogic, tnRtgsgeneratechequeno, tcRtgsseries, tnExcludepoa, loDefBank, loTrsBank, CsvFileName, tnOnlyIntraday, tnSpanchargecode, tnFuturereceipt, tnExcludeSuspendedscrip, tdSpandate, tnIgnorePoabenefitflag, tnTransfermodeclearance, tnIgnoreAdhoc, tnIgnorecusaaccount, tnage, tnIgnoreNriclient, tnIgnorePOAValuation, tnDeducttodayqty, tdPoadate, tnIgnoreCashVarmargin, tnIgnoreFundedstocks, tnExcludeSebimtfledgerbalance);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         // This list has to stay identical in order to the in-process call above,
                         // or the two paths would behave differently for the same request.
@@ -176,7 +182,11 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        // The argument order is shared with the remote call below, and the four
+                        // narration lines are passed in sequence 1 to 4.
+                        completion.mResult = new BLL.bllPaymentDeterminationReport(Owner.CurrentUserObj).Paytoreleasesave(tcPayxmlfile, tcExchangecode, tdVoucherdate, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tnRtgsgeneratechequeno, tnUseCommonsequence, tnPurpose, lbFiltered);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.Paytoreleasesave(tcPayxmlfile, tcExchangecode, tdVoucherdate, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tnRtgsgeneratechequeno, tnUseCommonsequence, tnPurpose, lbFiltered);
                     }
@@ -214,7 +224,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.bllPaymentDeterminationReport(Owner.CurrentUserObj).getPayDetLastChqNo(listBank);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.getPayDetLastChqNo(listBank);
                     }
@@ -251,7 +263,13 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        // The in-process path fills the owner's array through ref. The next line
+                        // then copies that array into RoleButton, so both paths leave RoleButton
+                        // set.
+                        completion.mResult = new BLL.bllSetelmentMaster(Owner.CurrentUserObj).getSettelmentMasterDetails(ref Owner.RoleButtonArrey);
+                        Owner.RoleButton = new List<string>(Owner.RoleButtonArrey);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         // The remote path writes straight into Owner.RoleButton through out.
                         completion.mResult = client.getSettelmentMasterDetails(out Owner.RoleButton);
@@ -293,7 +311,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.bllSetelmentMaster(Owner.CurrentUserObj).getClearingExchdet(tcExchange, tcBooktypecode);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.getClearingExchdet(tcExchange, tcBooktypecode);
                     }
@@ -332,7 +352,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.bllSetelmentMaster(Owner.CurrentUserObj).ExProcSettleMast(vGetProcSettleParam, UserAction);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.ExProcSettleMast(vGetProcSettleParam, UserAction);
                     }
@@ -380,7 +402,10 @@ namespace FenraTo.DayToDayProxy {
                 // the event carries an empty string rather than null.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        // The in-process layer takes the output type by ref as the last parameter.
+                        completion.mResult = new BLL.bllSetelmentMaster(Owner.CurrentUserObj).getDosReportSettelmentMaster(tcExchange, tcBooktype, tnFileType, tncopies, tcfilename, ref completion.p_OutputType);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         // The remote proxy puts the out parameter first, ahead of the inputs. Keep
                         // these two orders apart when editing either call.
@@ -422,7 +447,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.BllAutoReconciliation(Owner.CurrentUserObj).getBankCodeDetails(bankRecoType);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.getBankCodeDetails(bankRecoType);
                     }
@@ -461,7 +488,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.BllAutoReconciliation(Owner.CurrentUserObj).GetBankRecoDetails(autoBankParam, bankRecoType);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.GetBankRecoDetails(autoBankParam, bankRecoType);
                     }
@@ -498,7 +527,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.BllAutoReconciliation(Owner.CurrentUserObj).getPayoutDateLimit(exchangeCode);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.getPayoutDateLimit(exchangeCode);
                     }
@@ -542,7 +573,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.BllAutoReconciliation(Owner.CurrentUserObj).InsertReconcileRecords(fileName, bankCode, bankRecoType, tnIgnorecheck, naspuniqueid);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.InsertReconcileRecords(fileName, bankCode, bankRecoType, tnIgnorecheck, naspuniqueid);
                     }
@@ -585,7 +618,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.BllAutoReconciliation(Owner.CurrentUserObj).createReceiptImportFile(fileName, bankCode, bankRecoType, shortDate, workingDate, tnPurpose);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.createReceiptImportFile(fileName, bankCode, bankRecoType, shortDate, workingDate, tnPurpose);
                     }
@@ -621,7 +656,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.BllAutoReconciliation(Owner.CurrentUserObj).getJvDetails();
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.getJvDetails();
                     }
@@ -663,7 +700,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.BllAutoReconciliation(Owner.CurrentUserObj).JvSaveDetails(FileName, JvSeries, JvDate, JvNumber, JvExchange);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.JvSaveDetails(FileName, JvSeries, JvDate, JvNumber, JvExchange);
                     }
@@ -699,7 +738,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.BllManualReconciliation(Owner.CurrentUserObj).getBankDetails();
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.getBankDetails();
                     }
@@ -738,7 +779,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Owner.TwoTier) {
+                        completion.mResult = new BLL.BllManualReconciliation(Owner.CurrentUserObj).GetMannualRecoDetails(MannualBankParam, tcBankcode);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = client.GetMannualRecoDetails(MannualBankParam, tcBankcode);
                     }

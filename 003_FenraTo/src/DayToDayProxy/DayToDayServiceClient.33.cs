@@ -28,7 +28,10 @@ namespace FenraTo.DayToDayProxy {
                     // ServiceFactory. Both branches must return the same type so the completion
                     // args are identical either way.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BllManualReconciliation objManualReconciliation = new BLL.BllManualReconciliation(CurrentUserObj);
+                        mResult = objManualReconciliation.SaveMannualRecoDetails(tcBankrecoxmlfile, vBankCode, vClearenceDate);
+                    }
                     else
                     {
                         // A fresh service client is created on every call and is never closed or
@@ -77,7 +80,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BllManualReconciliation objManualReconciliation = new BLL.BllManualReconciliation(CurrentUserObj);
+                        mResult = objManualReconciliation.getMonthYearDetails(tnStartYear, tnEndYear);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -111,7 +117,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BllManualReconciliation objManualReconciliation = new BLL.BllManualReconciliation(CurrentUserObj);
+                        mResult = objManualReconciliation.getClientSec(tcBankCode);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -144,7 +153,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllIBTLookup objManualReconciliation = new BLL.bllIBTLookup(CurrentUserObj);
+                        mResult = objManualReconciliation.GetIBTLookup();
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -178,7 +190,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllIBTLookup objManualReconciliation = new BLL.bllIBTLookup(CurrentUserObj);
+                        mResult = objManualReconciliation.UpdateIBT(vIBT);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -212,7 +227,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllCustodianDVPTradeBreakup objCustodianDVPTradeBreakup = new BLL.bllCustodianDVPTradeBreakup(CurrentUserObj);
+                        mResult = objCustodianDVPTradeBreakup.getCustodialClientlisttable(tcCashstring, tcFostring, tnclientcodeAngle, tnScripCodeAngle);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -247,7 +265,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllCustodianDVPTradeBreakup objCustodianDVPTradeBreakup = new BLL.bllCustodianDVPTradeBreakup(CurrentUserObj);
+                        mResult = objCustodianDVPTradeBreakup.SetCustodialDVPBreakup(Exchcode, Groupcode, Vallan, ClientCode, ScripCode, Operation);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -282,7 +303,18 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllScripWiseMarkupDelivery objScripWiseMarkupDelivery = new BLL.bllScripWiseMarkupDelivery(CurrentUserObj);
+                        // RoleButtonArrey and RoleButton are instance members, not locals. Two
+                        // overlapping calls on one client can overwrite each other's role buttons
+                        // before either completion runs, so a handler may see the list from a
+                        // different call.
+                        mResult = objScripWiseMarkupDelivery.getNoDeliveryInformation(SettlementFilter, OptionName, FilterString, ref RoleButtonArrey);
+                        // This list is built only after the business call returns. If that call
+                        // throws, RoleButton keeps whatever an earlier call left in it, and that
+                        // stale value is what line 277 reports.
+                        RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -319,7 +351,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllScripWiseMarkupDelivery objScripWiseMarkupDelivery = new BLL.bllScripWiseMarkupDelivery(CurrentUserObj);
+                        mResult = objScripWiseMarkupDelivery.GetXMLFileName(FileName, RateOfAmount, FilterCriteria);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -354,7 +389,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllScripWiseMarkupDelivery objScripWiseMarkupDelivery = new BLL.bllScripWiseMarkupDelivery(CurrentUserObj);
+                        mResult = objScripWiseMarkupDelivery.getClientlisttable(tcCashstring, tcFostring, tnclientcodeAngle, tnScripCodeAngle, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -389,7 +427,13 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllShortageAllocation objbllShortageAllocation = new BLL.bllShortageAllocation(CurrentUserObj);
+                        mResult = objbllShortageAllocation.InternalMarketShortage(SettlementFilter, Exchange, BookType, Settlement, AllowReduction, InternalCode, tcProductfilter, tdMarketdate, ref RoleButtonArrey);
+                        // The list is rebuilt from the shared array after the call, so it reflects
+                        // whichever call last wrote RoleButtonArrey.
+                        RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -423,7 +467,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllShortageAllocation objbllShortageAllocation = new BLL.bllShortageAllocation(CurrentUserObj);
+                        mResult = objbllShortageAllocation.GetShortageXMLFile(FileName, FilePath, FilterCriteria, tcInternalcode, tdPayoutdate);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -456,7 +503,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllShortageAllocation objbllShortageAllocation = new BLL.bllShortageAllocation(CurrentUserObj);
+                        mResult = objbllShortageAllocation.GetInternalCode(InternalCode);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -490,7 +540,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
+                        mResult = objbllYesBankReceipt.YesBank(fileName);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -525,7 +578,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
+                        mResult = objbllYesBankReceipt.GetAccountNumber(ClientCode, AccountNumber, tcOptionType, ref RoleButtonArrey);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -561,7 +617,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
+                        mResult = objbllYesBankReceipt.GetClientCode();
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -594,7 +653,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
+                        mResult = objbllYesBankReceipt.GetNarrationCode();
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -631,7 +693,13 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
+                        // The in-process signature passes the two extra outputs by ref near the
+                        // end. The remote one passes them by out at the front. tnPurpose also sits
+                        // in a different position between the two.
+                        mResult = objbllYesBankReceipt.YesBankAdd(fileName, tcYesbankXmlfile, tdVoucherdate, tcSeriescode, tcSeriestag, Narration1, Narration2, Narration3, Narration4, tcCashbankcode, tcExchangecode, tcFilepath, tcYesbankcode, tdShortDate, OptionName, tnPurpose, ref tcVoucherfile, ref vFileDetail);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();
@@ -669,7 +737,12 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
+                        // Here tnPurpose follows the ref outputs, while in YesBankAdd it precedes
+                        // them, so the two business methods are not interchangeable.
+                        mResult = objbllYesBankReceipt.AtomYesBankAdd(fileName, tcYesbankXmlfile, tdVoucherdate, tcSeriescode, tcSeriestag, Narration1, Narration2, Narration3, Narration4, tcCashbankcode, tcExchangecode, tcFilepath, tcYesbankcode, tdShortDate, OptionName, ref tcVoucherfile, ref vFileDetail, tnPurpose);
+                    }
                     else
                     {
                         dayToDayService = ServiceFactory.CreateDayToDayClient();

@@ -29,7 +29,9 @@ namespace FenraTo.DayToDayProxy {
                     // CurrentUserObj. Otherwise a fresh service client is created for every call,
                     // so no client state is shared between calls.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllYesBankReceipt(CurrentUserObj).GetYesBankImage(ImageName);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -61,7 +63,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllYesBankReceipt(CurrentUserObj).AtomBankAdd(tcAtombankXmlfile, BranchCode, tnThirdpartycollection, tcThirdPartyaccount);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -90,7 +94,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllYesBankReceipt(CurrentUserObj).PaymentImportData(tcAtombankXmlfile);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -119,7 +125,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllMakerChecker(CurrentUserObj).PaymentCheckerMaker(tdEffectiveDate, tdLastDate, IncludeFO, ThisrPartyCheque, OptioName);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -151,7 +159,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllMakerChecker(CurrentUserObj).PaymentMakerCheckerSave(FileName, OptionName);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -181,7 +191,11 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The business layer takes an array, so the list is copied with ToArray.
+                        // The remote path passes the list itself.
+                        mResult = new BLL.bllMakerChecker(CurrentUserObj).PaymentCheckerMakerDelete(VouchrNumber.ToArray());
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -210,7 +224,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllAccuredBrok(CurrentUserObj).getAccruedrealized(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, tdStartdate, tdEnddate, tcDatacriteria, tcExchangeoperation, tnDifference, ref p_Error);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -239,7 +255,11 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The in-process method is UpdateOmgeoblock, while the service operation
+                        // is UpdateOmgeoBl.
+                        mResult = new BLL.bllInstitutionalsumm(CurrentUserObj).UpdateOmgeoblock(mList, tdTransactionDate, tnMenuUniqueID);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -264,7 +284,11 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The in-process method is getSearchClientlist. The service operation and
+                        // the completion event use the name GetsearchClient.
+                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).getSearchClientlist(tcFirmnumber, tcFiltercond, tcBranchFilter, tcSubstring);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -289,7 +313,11 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The in-process method is GetMasterDetails. The service operation and the
+                        // completion event use the name Getmaster.
+                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).GetMasterDetails(tcMainstring, tcstring);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -319,7 +347,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).GetDivAllocation(mList, tcScripcode, tdTransactiondt, tnRatepershare, tnDebitqtyforDiv, tlAllocatebyqty, tcScripxmlfile);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -350,7 +380,11 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The in-process method is JvExportforBenDiv, while the service operation
+                        // is ExportJVfordivallocation.
+                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).JvExportforBenDiv(tcXmlfilename, tcScripcode, tcScripname, tcJvnumber, tnUseseries, tcDebitaccode, tcExchCode, tcNarraion1, tcNarraion2, tcNarraion3, tcNarraion4, tcSeriscode, tcSeriestag, tdUpdatedt, tdJvDate, tnMarkDebitqty, tnRatepershare, tbBeneficiarydiv, lbScripimport, tcTdsaccount, tnTdsrate);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -375,7 +409,11 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The in-process method is GetLastseriesnumber, while the service
+                        // operation is GetLastseriesno.
+                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).GetLastseriesnumber(tcSeriescode);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -405,7 +443,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).GetDivPoolAllocation(tcScripcode, tdTransactiondt, tnRatepershare, tdEnddate, tcScripxmlfile);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -436,7 +476,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBeneficiaryDivAllocation(CurrentUserObj).GetLockstatus(tdJvdate);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -465,7 +507,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllPOAPayin(CurrentUserObj).getcompaylist(tnAngleselection, tdTransaction, tcMainstring, tcSubstring);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -499,7 +543,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.DayToDay.Demat_Stock_Transfer.bllJvForReversalFinance(CurrentUserObj).GetJvForReversalFinance(tcStartJvnumber, tcEndJvnumber, tdTransactiondate, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, ref vFileDetail);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();
@@ -530,7 +576,9 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllPOAPayin(CurrentUserObj).POAPayinDetails(TranDate, tcOption);
+                    }
                     else
                     {
                         DayToDayServiceClient cls1 = ServiceFactory.CreateDayToDayClient();

@@ -17,7 +17,9 @@ namespace FenraTo.DayToDayProxy {
                     // When TwoTier is true, the business layer runs in-process with the current
                     // user object. Otherwise each call builds its own remote client through
                     // ServiceFactory.
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllPOAPayin(this.CurrentUserObj).poatomarketinstruction(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdPoadate, tcDpid, tnProductpickup, tcDepository,tcTransfercritieria, tcBackend, tdExecutiondate, tnTimeselection, tdStartdate, tdEnddate, tnIgnorenbfcfirm,tcNbfcFirmnumber, tnOnlylasclient, tnSpicepoa,tnCheckholding, multiDP, tcResponseFile,   tnPoainNbfc, tcSecuritiesFirmnumber, OptionName, tnOfferforbuy,tcExchangecode, tcBooktype, tcBooktypecode,tnSettlement, tcOperation, tnIgnoreSpanclient, tdTransactiondate,tcScripfilter, tcPoadpid, tcPoadpcode, tnOnlyFinance, tdFinancedate,tnUseallPoaid, tcEarlyPayinsettlement, tnNonpoastocks, tnUsedeemedpayin,tnUseonlyunpledge, tnChecksegment, tnMarketHoursPayin,tnOtprejectedrecords, tdOtpdate);
+                    } else {
                         // A new client is created for every call, so concurrent async calls never
                         // share one channel.
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -55,7 +57,13 @@ namespace FenraTo.DayToDayProxy {
                 // fails.
                 Model.clsZipFile mResult = null;Model.clsZipFile loGrid = null;string WarningMsg = string.Empty;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier == true) {
+                        // In the in-process call the out arguments sit in the middle of the list.
+                        // The order has to match the business-layer signature exactly, because
+                        // many neighbouring arguments share the int and string types and a shift
+                        // would still compile.
+                        mResult = new BLL.bllPOAPayin(this.CurrentUserObj).poaExport(tnDatasessionid, tcCertificateSubject, tcDpid, tnChequeno, tnLasclients, tcBackend, tnHoldingbalance, tcPoaFile, tdExecutiondate, tnSpicePoa, tcFilepath, tnMultidp, tnDirectexport, tnNsdledpm, tnSettlementPocket, tcTransferto, tcDepository, tnPrefixformat, tnReasoncode, tcReasondesc, tnPhysicaltransfer, tcPoadpid, tcPoadpcode, tcPrefix, tnBatchnumber, tnOfferforbuy, tnDireExpLDDp, tdPoadate, tcOption, out WarningMsg, tnEasiformat, tnNonpoastocks, tnTransnetformat, tnEdisnsdlearlypayin, tnDirectAPI, tnMarketHoursPayin, out loGrid, tcExchangeOperation, tcDdpiPoaid, tcDdpiPoacode, tnUccCompulsory);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         // The remote proxy takes the WarningMsg out argument first, unlike the
                         // business-layer call above. Both lists must be kept in step with their
@@ -82,7 +90,11 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier == true) {
+                        // The stock update takes the POA data as a file reference string and
+                        // returns a string result.
+                        mResult =   new BLL.bllPOAPayin(this.CurrentUserObj).setPoastkupdate(tcPoaxmlfile, tdPoadate);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.setPoastkupdate(tcPoaxmlfile, tdPoadate);
                     }
@@ -104,7 +116,11 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        // Master details are loaded through the manual-transaction business class,
+                        // not the POA one, and this call takes no inputs.
+                        mResult = new BLL.BllManualTransEntryMTC(this.CurrentUserObj).getMasterDtls();
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getMasterDtls();
                     }
@@ -126,7 +142,11 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        // The arguments are passed through unchanged in the same order on both
+                        // paths. Any reordering must be made on both lines.
+                        mResult = new BLL.BllManualTransEntryMTC(this.CurrentUserObj).CompanyForExchange_Booktype(tcExchangecode, tcBooktypecode, tnFullstkcode, tcDbfalias, tnIndexorder, tnDatasessionid, tcMainstring, tnAngleselection);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.CompanyForExchange_Booktype(tcExchangecode, tcBooktypecode, tnFullstkcode, tcDbfalias, tnIndexorder, tnDatasessionid, tcMainstring, tnAngleselection);
                     }
@@ -148,7 +168,12 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        // The business-layer method is getClientNetRate, while the remote
+                        // operation is ClientNetRateDtls. They take the same arguments in the same
+                        // order.
+                        mResult = new BLL.BllManualTransEntryMTC(this.CurrentUserObj).getClientNetRate(tcExchcode, tcExchangeoperation, tcBooktypecode, tnProductcode, tcClientcode, tcInternalclientcode, tcScripcode, tdTransactiondate, tcBuyselltype, tnMarketrate, tnStrikeprice, tcInstrumenttype, tnQuantity);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         // Rate and quantity travel as double. The net rate comes back as a string,
                         // not a number.
@@ -172,7 +197,11 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        // Both paths return a string result for the save. It is null if the call
+                        // throws.
+                        mResult = new BLL.BllManualTransEntryMTC(this.CurrentUserObj).SaveManualTransEntry(tcExchangecode, tcBooktypecode, tnSettlement, tcManualEntryFile, tcOperation, tdTransactiondate, tcFilepath, tcBooktype, tnConvertqtystring, tcMembercode, tlClienttoclient);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.SaveManualTransEntry(tcExchangecode, tcBooktypecode, tnSettlement, tcManualEntryFile, tcOperation, tdTransactiondate, tcFilepath, tcBooktype, tnConvertqtystring, tcMembercode, tlClienttoclient);
                     }
@@ -194,7 +223,11 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        // The business-layer method is getClientList, while the remote operation
+                        // is getMTCClientList.
+                        mResult = new BLL.BllManualTransEntryMTC(this.CurrentUserObj).getClientList(tcMainstring, tcOption);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getMTCClientList(tcMainstring, tcOption);
                     }
@@ -218,7 +251,9 @@ namespace FenraTo.DayToDayProxy {
                 // reports 0, so the Error must be checked before the value is trusted.
                 int mResult = 0;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        mResult = new BLL.BllManualTransEntryMTC(this.CurrentUserObj).getCheckLockStatus(tcFieldname, tcExchange, tcBooktypecode, tnVallan, tcDbfalias, tdFinancedate, tlFinance);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getCheckLockStatus(tcFieldname, tcExchange, tcBooktypecode, tnVallan, tcDbfalias, tdFinancedate, tlFinance);
                     }
@@ -245,7 +280,11 @@ namespace FenraTo.DayToDayProxy {
                 // its second slot even when the call fails.
                 string FinUptoDate = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        // The business-layer call returns the finance date as text through an out
+                        // parameter, alongside the zip result.
+                        mResult = new BLL.bllAutoPayVoucher(this.CurrentUserObj).AutoPayVoucherDetails(out FinUptoDate);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.AutoPayVoucherDetails(out FinUptoDate);
                     }
@@ -272,7 +311,11 @@ namespace FenraTo.DayToDayProxy {
                 // event always has two string slots.
                 Model.clsZipFile mResult = null;string lcFirstex = string.Empty; string lcSecondex = string.Empty;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier == true) {
+                        // On this path the two out arguments sit just before the NRI flags. On the
+                        // remote call they come first, so each list must follow its own signature.
+                        mResult = new BLL.bllAutoPayVoucher(this.CurrentUserObj).payauto(tdVoucherdate, tdEffectivedate, tdLastdate, tnDatasessionid, tnIgnoreamount, tcSeriescode, tcBackend, tnSeriescorrelate, tcExchangecode, tcBooktype, tcBooktypecode, tnSettlement, tnSettleselect, tnVoucherno, tcCqddno, tcClientcategory, tcBankcode, tnIncludefobal, tcBranchFile, tnClearbalance, tnIncludemargin, tnEntirebank, tcClientbankcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcCashsettlementfilter, tnEntireOperation, tcOperationcode, tnIgnoreAdhoc, tnProducbreakup, out lcFirstex, out lcSecondex, tnIgnoreNriclient, tnNRILogic);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         // The remote proxy puts both out arguments at the head of the list, ahead
                         // of the voucher date.
@@ -299,7 +342,12 @@ namespace FenraTo.DayToDayProxy {
                 // ResultVal starts empty and is sent as the second result of the completed event.
                 Model.clsZipFile mResult = null;string ResultVal = string.Empty;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier == true) {
+                        // The voucher save passes its rows as an XML file reference string
+                        // together with the series, narration and bank settings. The argument
+                        // order is the same on both paths.
+                        mResult = new BLL.bllAutoPayVoucher(this.CurrentUserObj).payautoSave(tdVoucherdate, tdStartdate, tcXmlFile, tcSeriescode, tcSeriestag, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcCashbankcode, tcExchangecode, tnCqddno, tlAutoBankpickup, tnRtgsgeneratechequeno, tcCliTransferfile, tnProducbreakup, tnPaymentpurpose);
+                    } else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.payautoSave(tdVoucherdate, tdStartdate, tcXmlFile, tcSeriescode, tcSeriestag, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcCashbankcode, tcExchangecode, tnCqddno, tlAutoBankpickup, tnRtgsgeneratechequeno, tcCliTransferfile, tnProducbreakup, tnPaymentpurpose);
                     }

@@ -7,7 +7,23 @@ namespace FenraTo.DayToDayProxy {
       if (Database.bllDatabase.isLocalMachine) {
         System.Action mAsynInvoke = delegate() {
           try {
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (TwoTier) {
+              BLL.bllBonusallocation mObjBll = new BLL.bllBonusallocation (CurrentUserObj);
+              System.Object mResult = mObjBll.genBonusallocatesaved (tcXmlfile, tcExchcode, tcBooktypecode, tnSettlement, tdUpdate, 
+                  tcScripcode, tcTranBooktypecode, tdTransactiondate, tdDematdate, tcNewScripcode, 
+                  tcNewScripname, tcNewIsincode, strOption, tnBonusRate, tblAllocatebyqty, tlPOAstock, 
+                  tlOnlyPOA, tcPOABooktypecode, tdEntrydate, tnStartratio, tnEndratio, tnAvoidfraction, 
+                  tnOpenSettlement, tdPOADate, tnFundedstock, tcFundedstockExch, tcFundedstockBooktype, 
+                  tnFundedstockVallan);
+              System.Exception _Exception = null;
+              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
+                      if ((this.getExportBonusallocCompleted != null)) {
+                        this.getExportBonusallocCompleted(this, new getExportBonusallocCompletedEventArgs (new object[] {
+                          mResult
+                        }, _Exception, false, userState));
+                      }
+              }));
+            }
             else {
               DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
               System.Object mResult = mObject.getExportBonusalloc (tcXmlfile, tcExchcode, tcBooktypecode, tnSettlement, tdUpdate, 
@@ -48,7 +64,20 @@ namespace FenraTo.DayToDayProxy {
       if (Database.bllDatabase.isLocalMachine) {
         System.Action mAsynInvoke = delegate() {
           try {
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (TwoTier) {
+              BLL.bllBonusallocation mObjBll = new BLL.bllBonusallocation (CurrentUserObj);
+              Model.clsZipFile mResult = mObjBll.getBonusallcdet (mList, tcExchange, tcBooktypecode, tnSettlement, tcscripcode, tnStartratio, 
+                  tnEndration, tdUptodt, tnAvoidfraction, strOption, tlAllocatebyqty, tlPoastock, tnPoolaccount, 
+                  tdStartdate, tdEnddate, mScriplist, tbOnlyPOA, tnAngleselection, tlOnlyPool);
+              System.Exception _Exception = null;
+              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
+                      if ((this.getdetforBonusallocCompleted != null)) {
+                        this.getdetforBonusallocCompleted(this, new getdetforBonusallocCompletedEventArgs (new object[] {
+                          mResult
+                        }, _Exception, false, userState));
+                      }
+              }));
+            }
             else {
               DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
               Model.clsZipFile mResult = mObject.getdetforBonusalloc (mList, tcExchange, tcBooktypecode, tnSettlement, tcscripcode, tnStartratio, 
@@ -86,7 +115,19 @@ namespace FenraTo.DayToDayProxy {
       if (Database.bllDatabase.isLocalMachine) {
         System.Action mAsynInvoke = delegate() {
           try {
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (TwoTier) {
+              BLL.bllBonusallocation mObjBll = new BLL.bllBonusallocation (CurrentUserObj);
+              Model.clsZipFile mResult = mObjBll.getLiquidbees (tcXmlfilename, tcExchange, tcBooktypecode, tnSettlement, tcScripcode, 
+                  tdUptodt);
+              System.Exception _Exception = null;
+              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
+                      if ((this.getLiquidbeesCompleted != null)) {
+                        this.getLiquidbeesCompleted(this, new getLiquidbeesCompletedEventArgs (new object[] {
+                          mResult
+                        }, _Exception, false, userState));
+                      }
+              }));
+            }
             else {
               DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
               Model.clsZipFile mResult = mObject.getLiquidbees (tcXmlfilename, tcExchange, tcBooktypecode, tnSettlement, tcScripcode, 
@@ -123,7 +164,19 @@ namespace FenraTo.DayToDayProxy {
       if (Database.bllDatabase.isLocalMachine) {
         System.Action mAsynInvoke = delegate() {
           try {
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (TwoTier) {
+              BLL.bllBonusallocation mObjBll = new BLL.bllBonusallocation (CurrentUserObj);
+              System.Object mResult = mObjBll.saveLiquidbees (tcXmlfile, tcExchcode, tcBooktypecode, tnSettlement, tdUpdate, 
+                  tcScripcode, tcTranBooktypecode);
+              System.Exception _Exception = null;
+              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
+                      if ((this.saveLiquidbeesallocCompleted != null)) {
+                        this.saveLiquidbeesallocCompleted(this, new saveliquidbeesallocCompletedEventArgs (new object[] {
+                          mResult
+                        }, _Exception, false, userState));
+                      }
+              }));
+            }
             else {
               DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
               System.Object mResult = mObject.saveliquidbeesalloc (tcXmlfile, tcExchcode, tcBooktypecode, tnSettlement, tdUpdate, 
@@ -160,7 +213,18 @@ namespace FenraTo.DayToDayProxy {
       if (Database.bllDatabase.isLocalMachine) {
         System.Action mAsynInvoke = delegate() {
           try {
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (TwoTier) {
+              BLL.bllBonusallocation mObjBll = new BLL.bllBonusallocation (CurrentUserObj);
+              System.Object mResult = mObjBll.checkisincode (tcisincode, tcClientcode, tcScripcode);
+              System.Exception _Exception = null;
+              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
+                      if ((this.checkisinCompleted != null)) {
+                        this.checkisinCompleted(this, new checkisinCompletedEventArgs (new object[] {
+                          mResult
+                        }, _Exception, false, userState));
+                      }
+              }));
+            }
             else {
               DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
               System.Object mResult = mObject.checkisin (tcisincode, tcClientcode, tcScripcode);
@@ -196,7 +260,18 @@ namespace FenraTo.DayToDayProxy {
       if (Database.bllDatabase.isLocalMachine) {
         System.Action mAsynInvoke = delegate() {
           try {
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (TwoTier) {
+              BLL.bllBonusallocation mObjBll = new BLL.bllBonusallocation (CurrentUserObj);
+              Model.clsZipFile mResult = mObjBll.GetMasterdetforBonus ();
+              System.Exception _Exception = null;
+              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
+                      if ((this.getMasterdetforBonusallocCompleted != null)) {
+                        this.getMasterdetforBonusallocCompleted(this, new getMasterdetforBonusallocCompletedEventArgs (new object[] {
+                          mResult
+                        }, _Exception, false, userState));
+                      }
+              }));
+            }
             else {
               DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
               Model.clsZipFile mResult = mObject.getMasterdetforBonusalloc ();
@@ -232,7 +307,24 @@ namespace FenraTo.DayToDayProxy {
       if (Database.bllDatabase.isLocalMachine) {
         System.Action mAsynInvoke = delegate() {
           try {
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (TwoTier) {
+              BLL.bllReceiptRequest mObjBll = new BLL.bllReceiptRequest (CurrentUserObj);
+              string ClientName;
+              string PanNo;
+              string Branchcode;
+              Model.clsZipFile mResult = mObjBll.GetBankAccount (ClientCode, out ClientName, out PanNo, out Branchcode);
+              System.Exception _Exception = null;
+              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
+                      if ((this.GetBankAccountCompleted != null)) {
+                        this.GetBankAccountCompleted(this, new GetBankAccountCompletedEventArgs (new object[] {
+                          mResult,
+                          ClientName,
+                          PanNo,
+                          Branchcode
+                        }, _Exception, false, userState));
+                      }
+              }));
+            }
             else {
               DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
               string ClientName;
@@ -274,7 +366,18 @@ namespace FenraTo.DayToDayProxy {
       if (Database.bllDatabase.isLocalMachine) {
         System.Action mAsynInvoke = delegate() {
           try {
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (TwoTier) {
+              BLL.bllReceiptRequest mObjBll = new BLL.bllReceiptRequest (CurrentUserObj);
+              Model.clsZipFile mResult = mObjBll.getImage (ClientCode, token);
+              System.Exception _Exception = null;
+              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
+                      if ((this.getImageCompleted != null)) {
+                        this.getImageCompleted(this, new getImageCompletedEventArgs (new object[] {
+                          mResult
+                        }, _Exception, false, userState));
+                      }
+              }));
+            }
             else {
               DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
               Model.clsZipFile mResult = mObject.getImage (ClientCode, token);
@@ -310,7 +413,18 @@ namespace FenraTo.DayToDayProxy {
       if (Database.bllDatabase.isLocalMachine) {
         System.Action mAsynInvoke = delegate() {
           try {
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (TwoTier) {
+              BLL.bllCashEquivalents mObjBll = new BLL.bllCashEquivalents (CurrentUserObj);
+              Model.clsZipFile mResult = mObjBll.getColCashEquilanDetails ();
+              System.Exception _Exception = null;
+              ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
+                      if ((this.getColCashEquilanDetailsCompleted != null)) {
+                        this.getColCashEquilanDetailsCompleted(this, new getColCashEquilanDetailsCompletedEventArgs (new object[] {
+                          mResult
+                        }, _Exception, false, userState));
+                      }
+              }));
+            }
             else {
               DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
               Model.clsZipFile mResult = mObject.getColCashEquilanDetails ();

@@ -23,7 +23,9 @@ namespace FenraTo.DayToDayProxy {
                     // When TwoTier is set, the business layer runs in this process under
                     // CurrentUserObj. Otherwise a fresh service client is made for this one call,
                     // so calls never share a channel.
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllCashEquivalents(this.CurrentUserObj).getCompanyDetails(tcMainstring);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getCompanyDetails(tcMainstring);
@@ -67,7 +69,9 @@ namespace FenraTo.DayToDayProxy {
                 try {
                     // The local path and the remote path share the same argument order. Keep them
                     // in step when adding a parameter.
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllInstutionalXLSConfirmation(this.CurrentUserObj).InstXLSGetClient(tcClientFilter, tdTransactiondate, tnAnglselection, tcContractselfilter, tcCashclientfilter, tcfoclientfilter);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.InstXLSGetClient(tcClientFilter, tdTransactiondate, tnAnglselection, tcContractselfilter, tcCashclientfilter, tcfoclientfilter);
@@ -105,7 +109,9 @@ namespace FenraTo.DayToDayProxy {
                 // the error before reading the list.
                 System.Collections.Generic.List<Model.clsZipFile> mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllInstutionalXLSConfirmation(this.CurrentUserObj).Instexcelreport(vFIISelected, tdTransactiondate, tnAnglselection, tcContractselfilter, tcFamilyfilter, tcCashclientfilter, tcfoclientfilter, tcFromEmailId, tcSubject, tcEmailBody, tlSendMail, ClubExcel, tcToEmailId);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.Instexcelreport(vFIISelected, tdTransactiondate, tnAnglselection, tcContractselfilter, tcFamilyfilter, tcCashclientfilter, tcfoclientfilter, tcFromEmailId, tcSubject, tcEmailBody, tlSendMail, ClubExcel, tcToEmailId);
@@ -139,7 +145,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllInstutionalXLSConfirmation(this.CurrentUserObj).getFIIXLSFamilyMaster(lcSearchstring, lcSubString);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getFIIXLSFamilyMaster(lcSearchstring, lcSubString);
@@ -173,7 +181,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllSmsCharges(this.CurrentUserObj).getMasterDtls();
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getSmsMasterDtls();
@@ -206,7 +216,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllSmsCharges(this.CurrentUserObj).getSmsClientDtls(tcMainString);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getSmsClientDtls(tcMainString);
@@ -240,7 +252,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllSmsCharges(this.CurrentUserObj).GenerateSmsCharges(tdJournaldate, tcSpecialjv, tcSeriescode, tcExchangecode, tcBooktypecode, tnSettlement, tcCreditAccount, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tnFilegeneration);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.GenerateSmsCharges(tdJournaldate, tcSpecialjv, tcSeriescode, tcExchangecode, tcBooktypecode, tnSettlement, tcCreditAccount, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tnFilegeneration);
@@ -274,7 +288,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllNbfcLetters(this.CurrentUserObj).GetFirmNumber();
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.GetFirmNUmber();
@@ -307,7 +323,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).getNBFCtoSecuritiesDetails();
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getNBFCtoSecuritiesDetails();
@@ -340,7 +358,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).getNBFCtoSecuritiesDetailsFilter(firm);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getNBFCtoSecuritiesDetailsFilter(firm);
@@ -374,7 +394,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).GetNBFCtoSecuritybll(nbfc);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.GetNBFCtoSecurity(nbfc);
@@ -414,7 +436,9 @@ namespace FenraTo.DayToDayProxy {
                     // Many adjacent parameters share a type (strings, doubles, longs, ints). Both
                     // calls must keep this exact order, or values land in the wrong fields without
                     // a compile error.
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).InsertNBFCtoSecuritybll(icimportfile, icnbfcfile, icsecuritiesfile, icfiledirectory, icnbfcvoucherseries, icnbfcexchange, innbfcvoucherno, idnbfcvoucherdate, icnbfccashbank, icnbfcchequenumber, icnbfcnarrationline1, icnbfcnarrationline2, icnbfcnarrationline3, icnbfcnarrationline4, icsecuritiesfirmnumber, icsecuritiesvoucherseries, icsecuritiesexchange, insecuritiesvoucherno, idsecuritiesvoucherdate, icsecuritiescashbank, icsecuritiesnarrationline1, icsecuritiesnarrationline2, icsecuritiesnarrationline3, icsecuritiesnarrationline4, icexportbankformat, icnbfcshortcode, icnbfcbankaccountnumber, icnbfcbankbranch, icsecuritiesbankaccountnumber, icnbfctransfer, NNbfcBreakupValue, NNbfcMinimumBalance, tcOption, tnPurpose, tnautomarkbankreco);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.insertNBFCtoSecurity(icimportfile, icnbfcfile, icsecuritiesfile, icfiledirectory, icnbfcvoucherseries, icnbfcexchange, innbfcvoucherno, idnbfcvoucherdate, icnbfccashbank, icnbfcchequenumber, icnbfcnarrationline1, icnbfcnarrationline2, icnbfcnarrationline3, icnbfcnarrationline4, icsecuritiesfirmnumber, icsecuritiesvoucherseries, icsecuritiesexchange, insecuritiesvoucherno, idsecuritiesvoucherdate, icsecuritiescashbank, icsecuritiesnarrationline1, icsecuritiesnarrationline2, icsecuritiesnarrationline3, icsecuritiesnarrationline4, icexportbankformat, icnbfcshortcode, icnbfcbankaccountnumber, icnbfcbankbranch, icsecuritiesbankaccountnumber, icnbfctransfer, NNbfcBreakupValue, NNbfcMinimumBalance, tcOption, tnPurpose, tnautomarkbankreco);
@@ -452,7 +476,10 @@ namespace FenraTo.DayToDayProxy {
                 string chequeno = string.Empty;
                 double cashamount = 0d;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        // The local layer fills chequeno and cashamount by ref.
+                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).showDD(tcAccounttype, tcCashbankcode, tcSeriescode, tnVoucherno, ref chequeno, ref cashamount);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         // The remote proxy returns the same two values as out parameters, placed
@@ -492,7 +519,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllAuditBranchMaster(this.CurrentUserObj).getAuditReceiptRequest(tdStartdate, tdEnddate, tcOperator, tnEntireOperator);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.AuditReceiptRequest(tdStartdate, tdEnddate, tcOperator, tnEntireOperator);
@@ -526,7 +555,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllReceiptRequest(this.CurrentUserObj).ChangeDeliveryStatus(FileName);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.ChangeDeliveryStatus(FileName);
@@ -560,7 +591,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.BLLDefaulterTag(this.CurrentUserObj).getClientdefaulter(dtTrDate);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getClientdefaulter(dtTrDate);
@@ -594,7 +627,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.BLLDefaulterTag(this.CurrentUserObj).updateDefTag(lstDefaulter);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.updateDefTag(lstDefaulter);
@@ -628,7 +663,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.BLLShortMarginClient(this.CurrentUserObj).getShortMarginCli(ldStartDate, ldEndDate);
+                    }
                     else {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getShortMarginCli(ldStartDate, ldEndDate);

@@ -18,7 +18,11 @@ namespace FenraTo.DayToDayProxy {
                     try
                     {
                         if (this.TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        {
+                            // Locally this is RefereshData, while the service operation is
+                            // RefreshOfflineData. Both receive the same previous date.
+                            mResult = new BLL.bllOfflineOrderEntry(this.CurrentUserObj).RefereshData(previuosDate);
+                        }
                         else
                         {
                             FenraTo.DayToDayProxy.DayToDayServiceClient objDayToDayClient = ServiceFactory.CreateDayToDayClient();

@@ -24,7 +24,9 @@ namespace FenraTo.DayToDayProxy {
                     // remote day-to-day service. Both branches must take the same arguments in the
                     // same order, or the two modes will give different results.
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllPOAtoBen(base.CurrentUserObj).Poabenformula(tnDatasessionid, tnAngleselection, tdTransactiondate, tdEffectivedate, tdFinupto, tnIgnoreamount, tcDematsettlementfilter, tcBackend, tnDisplayledgerbalances, tnClearbalance, tnIgnorefirmnumber, tcFirmfilter, tnIncludefobal, tcBranchFilter, tcDematdetails, tnIncludemargin, tcCashsettlementfilter, tnHaircut, tnIgnorevalfactor, tcXmlFile, tdPoadate, tnTransfermodeclearance, tdSpandate, tnIgnoreSebimtf);
+                    }
                     else {
                         // A new service client is made for each call and is never closed or kept,
                         // so no channel state carries over from one call to the next.
@@ -68,7 +70,9 @@ namespace FenraTo.DayToDayProxy {
                 System.Exception _Exception = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        new BLL.bllPOAtoBen(base.CurrentUserObj).setPoastkupdate(tcPoaxmlfile, tdPoadate, tcPledgeeDpcode, tcPledgeeDpid, tcMarginreqfile, tcMachineIP, tcEntryDoneAt, tdExecutiondate);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         // In three-tier mode the service operation is named PoatoBenSave rather
@@ -104,7 +108,12 @@ namespace FenraTo.DayToDayProxy {
                 p_OutputType = string.Empty;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local business method returns the output type through a ref
+                        // parameter, while the service proxy returns it as an out parameter placed
+                        // first. Each argument list must keep its own order.
+                        mResult = new BLL.bllPOAPayin(base.CurrentUserObj).getDospoatomarketinstruction(tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename, ref p_OutputType);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getDospoatomarketinstruction(out p_OutputType, tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename);
@@ -139,7 +148,9 @@ namespace FenraTo.DayToDayProxy {
                 p_OutputType = string.Empty;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllPOAtoBen(base.CurrentUserObj).getDospoatobeninstruction(tcdwFilename, tdPoadate, tcDpid, tcDepository, tdExecutiondate, tcBendpcode, tnFileType, tncopies, tcfilename, tnExtraLine, ref p_OutputType);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         // The out parameter comes first in the service signature, and tnExtraLine
@@ -171,7 +182,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInsertShareIOdetails(base.CurrentUserObj).getScripwisedetails(ScripCode);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getScripwisedetails(ScripCode);
@@ -201,7 +214,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInsertShareIOdetails(base.CurrentUserObj).SaveInsertPhysical(listDistinctiveDet, param);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.SaveInsertPhysical(listDistinctiveDet, param);
@@ -231,7 +246,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllScripWiseDematDetails(base.CurrentUserObj).getSharesDematDetails(param, tnAngleSelction);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getSharesDematDetails(param, tnAngleSelction);
@@ -262,7 +279,11 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The leading "" fills the first parameter of the business method, which
+                        // has no counterpart in the service call.
+                        mResult = new BLL.bllScripWiseDematDetails(base.CurrentUserObj).InsertScripData("", fileName, tcExchange, tcSettlement, tdTransactionDate, tnUniqueMenuID);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.InsertScripData(fileName, tcExchange, tcSettlement, tdTransactionDate, tnUniqueMenuID);
@@ -293,7 +314,12 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local path fills an array by ref and then copies it into a new list.
+                        // The remote path fills the list directly through an out parameter.
+                        mResult = new BLL.bllScripWiseDematDetails(base.CurrentUserObj).CheckRole(ref RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         // On a failed call RoleButton keeps whatever value it had before, and that
@@ -328,7 +354,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllScripWiseDematDetails(base.CurrentUserObj).CheckSettlement(SelectedBseEXchItem);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.CheckSettlement(SelectedBseEXchItem);
@@ -359,7 +387,10 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllOpeningStock(base.CurrentUserObj).CheckRoleOpeningBooks(ref RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.CheckRoleOpeningBooks(out RoleButton);
@@ -389,7 +420,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllOpeningStock(base.CurrentUserObj).getOpeningStockdetails(param);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getOpeningStockdetails(param);
@@ -419,7 +452,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllOpeningStock(base.CurrentUserObj).savePortfolio(listdeleteditems, listscrip, param);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.savePortfolio(listdeleteditems, listscrip, param);
@@ -448,7 +483,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllOpeningStock(base.CurrentUserObj).SearchCashCompanyMaster(lcSubString);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.SearchCashCompanyMaster(lcSubString);
@@ -477,7 +514,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInternalCloseOut(base.CurrentUserObj).getInternalCloseOutDetails(param);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getInternalCloseOutDetails(param);
@@ -506,7 +545,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInternalCloseOut(base.CurrentUserObj).SaveinternalCloseOut(listinternalCloseOut, param);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.SaveinternalCloseOut(listinternalCloseOut, param);
@@ -535,7 +576,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllNBFCtoPOA(base.CurrentUserObj).getNBFCtoPOAdetails(param);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getNBFCtoPOAdetails(param);
@@ -564,7 +607,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllNBFCtoPOA(base.CurrentUserObj).SaveNBFCtoPOA(fileName);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.SaveNBFCtoPOA(fileName);
@@ -594,7 +639,9 @@ namespace FenraTo.DayToDayProxy {
                 mResult = null;
                 try {
                     if (base.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBuyInReversal(base.CurrentUserObj).GetBuyInData(param);
+                    }
                     else {
                         var client = ServiceFactory.CreateDayToDayClient();
                         mResult = client.getBuyInBookType(param);

@@ -32,7 +32,10 @@ namespace FenraTo.DayToDayProxy {
                     // directly, false goes through the service. The two paths must return the same
                     // shape, because the event args cannot tell them apart.
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBuyInReversal innerProxy = new BLL.bllBuyInReversal(CurrentUserObj);
+                        mResult = innerProxy.SaveBuyinReversal(listBuyinRev, param);
+                    }
                     else
                     {
                         // A fresh client is made on each call, so no channel state is shared
@@ -70,7 +73,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllNBFCtoPOA innerProxy = new BLL.bllNBFCtoPOA(CurrentUserObj);
+                        mResult = innerProxy.getBentoBendetails(filterBranchcode, param);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -100,7 +106,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllNBFCtoPOA innerProxy = new BLL.bllNBFCtoPOA(CurrentUserObj);
+                        mResult = innerProxy.SaveBentoBen(fileName, tlProductwiseentry);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -130,7 +139,16 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllCustodialMarkUnmark innerProxy = new BLL.bllCustodialMarkUnmark(CurrentUserObj);
+                        // The local BLL hands back an array through out RoleButtonArrey, while the
+                        // remote call hands back RoleButton directly. The list is rebuilt here so
+                        // both paths give the handler the same type.
+                        mResult = innerProxy.getCustodialMarkupdetails(param, out RoleButtonArrey);
+                        // Copying into a new List means later changes to the array do not reach
+                        // the list that is reported.
+                        RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -158,7 +176,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllCustodialMarkUnmark innerProxy = new BLL.bllCustodialMarkUnmark(CurrentUserObj);
+                        mResult = innerProxy.SaveCustodialMark(listMarkUnmark, param);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -187,7 +208,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllMakerCheckerClearance innerProxy = new BLL.bllMakerCheckerClearance(CurrentUserObj);
+                        mResult = innerProxy.getJVCheckerMakerData(param);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -217,7 +241,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllMakerCheckerClearance innerProxy = new BLL.bllMakerCheckerClearance(CurrentUserObj);
+                        mResult = innerProxy.InsertMakerChecker(indeleteanswer, icjvdetail);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -247,7 +274,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
+                        mResult = innerProxy.getpledgeSummaryDetails(param);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -277,7 +307,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
+                        mResult = innerProxy.SavepledgeSummaryDetails(fileName);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -307,7 +340,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
+                        mResult = innerProxy.SavePledgeResponce(fileName);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -336,7 +372,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
+                        mResult = innerProxy.GetPledgeDetails(tcoption);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -365,7 +404,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
+                        mResult = innerProxy.getUnpledgeReqDetails(param);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -394,7 +436,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllUnpledgeRequest innerProxy = new BLL.bllUnpledgeRequest(CurrentUserObj);
+                        mResult = innerProxy.UpdateUnpledgerequest(fileName);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -423,7 +468,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllInsertStockTransfer innerProxy = new BLL.bllInsertStockTransfer(CurrentUserObj);
+                        mResult = innerProxy.getInsertStockDetails(param);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -453,7 +501,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllInsertStockTransfer innerProxy = new BLL.bllInsertStockTransfer(CurrentUserObj);
+                        mResult = innerProxy.SaveInsertStockDetails(lstInsertStockDetails, listallocategrid, param);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -488,7 +539,11 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTurnoverChargesRefund innerProxy = new BLL.bllTurnoverChargesRefund(CurrentUserObj);
+                        // The BLL takes its out parameters after param.
+                        mResult = innerProxy.ChequeBounceChargesDetails(param, out tcOutputfile, out lozip, out JvOutFile);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -524,7 +579,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTurnoverChargesRefund innerProxy = new BLL.bllTurnoverChargesRefund(CurrentUserObj);
+                        mResult = innerProxy.SaveChequeBounceChargesDetails(param, tcChequexmlfile, out JvOutFile);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -556,7 +614,15 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllNBFCValuation innerProxy = new BLL.bllNBFCValuation(CurrentUserObj);
+                        // The local method is named RefreshNBFCVal, while the remote one is
+                        // RefreshNBFCValSc. Both feed the same completion event.
+                        mResult = innerProxy.RefreshNBFCVal(out RoleButtonArrey);
+                        // The array is converted to a List so the handler gets the same type as on
+                        // the remote path.
+                        RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -586,7 +652,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllNBFCValuation innerProxy = new BLL.bllNBFCValuation(CurrentUserObj);
+                        mResult = innerProxy.NBFCFile(XmlFileName);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -616,7 +685,10 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllNBFCValuation innerProxy = new BLL.bllNBFCValuation(CurrentUserObj);
+                        mResult = innerProxy.getStrikePriceDtls(tcExchangeCode, tcBookType, tnSettlement, tcCompCode);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();
@@ -647,7 +719,11 @@ namespace FenraTo.DayToDayProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllClientAngle innerProxy = new BLL.bllClientAngle(CurrentUserObj);
+                        // The two boolean flags come last. Swapping them would still compile.
+                        mResult = innerProxy.getClientAngle(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tcNotionalfilter, tlIncludebf, tlOptionsatprevclose);
+                    }
                     else
                     {
                         wcfProxy = ServiceFactory.CreateDayToDayClient();

@@ -15,7 +15,16 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (andb.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (andb.TwoTier) {
+                        // In two-tier mode the business layer fills RoleButtonArrey by ref; the
+                        // next line copies it into RoleButton so that both modes report the role
+                        // buttons through the same field.
+                        completion.mResult = new BLL.bllNBFCValuation(andb.CurrentUserObj).RefreshStrikePrice(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tcNotionalfilter, tlIncludebf, ref andb.RoleButtonArrey, tlOptionsatprevclose);
+                        // A new list is built from the array, so later changes to RoleButtonArrey
+                        // do not show up in RoleButton. If the business layer leaves the array
+                        // null, this constructor throws and the call is reported as failed.
+                        andb.RoleButton = new System.Collections.Generic.List<string>(andb.RoleButtonArrey);
+                    } else {
                         // Each call creates its own service client from the factory, so no channel
                         // is shared between concurrent operations.
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
@@ -85,7 +94,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllNBFCValuation(client.CurrentUserObj).SaveStrikePrice(tdTransactiondate, tXmlFilename, tnBonusmultiplier, tnReductionvalue, tcExchangeOperation, tnHavalarate);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.SaveStrikePrice(tdTransactiondate, tXmlFilename, tnBonusmultiplier, tnReductionvalue, tcExchangeOperation, tnHavalarate);
                     }
@@ -136,7 +147,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllBonusallocation(client.CurrentUserObj).getScripDemerger(mList, tcScripcode, tcExchange, tcBooktypecode, tnSettlement, tdUptodt, tlMaincompanyclosure, tlPoastock, tlOnlyPOA);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.getScripDemerger(mList, tcScripcode, tcExchange, tcBooktypecode, tnSettlement, tdUptodt, tlMaincompanyclosure, tlPoastock, tlOnlyPOA);
                     }
@@ -187,7 +200,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllBonusallocation(client.CurrentUserObj).getScripDemergerSave(tdUpdate, tcExchcode, tcBooktypecode, tcTranBooktypecode, tnSettlement, tcScripcode, tcXmlfile, tnMaincompanyclose, tcPOABooktypecode, tlPoastock, tdEntrydate, tlOnlyPoastock, tnOpensettlement, tdPOADate);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.getScripDemergerSave(tdUpdate, tcExchcode, tcBooktypecode, tcTranBooktypecode, tnSettlement, tcScripcode, tcXmlfile, tnMaincompanyclose, tcPOABooktypecode, tlPoastock, tdEntrydate, tlOnlyPoastock, tnOpensettlement, tdPOADate);
                     }
@@ -232,7 +247,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllChExecDate(client.CurrentUserObj).GetChangeExecdateDet(tcDepository, tcExchangecode, tnEntireserialno, tnStartserialno, tnEndserialno, tdOldExecutiondate, tnOnlybentoclient, tnPledgeinstruction);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.GetChangeExecdateDet(tcDepository, tcExchangecode, tnEntireserialno, tnStartserialno, tnEndserialno, tdOldExecutiondate, tnOnlybentoclient, tnPledgeinstruction);
                     }
@@ -275,7 +292,9 @@ namespace FenraTo.DayToDayProxy {
                 // exception, not null.
                 completion.mResult = false;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllChExecDate(client.CurrentUserObj).SaveChangeExecDate(tdNewExecutiondate, FileName, tnPledgeinstruction, tcOptionType, tcCurrentstatus);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.SaveChangeExecDate(tdNewExecutiondate, FileName, tnPledgeinstruction, tcOptionType, tcCurrentstatus);
                     }
@@ -321,7 +340,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDeleteStockTransfer(client.CurrentUserObj).getDeleteStockTransfer(nAngleselection, cDematsettlementfilter, dStartdate, dEnddate, cScripfilter);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.getDeleteStockTransfer(nAngleselection, cDematsettlementfilter, dStartdate, dEnddate, cScripfilter);
                     }
@@ -359,7 +380,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDeleteStockTransfer(client.CurrentUserObj).setDeleteStockTransfer(cTradexmlfile);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.setDeleteStockTransfer(cTradexmlfile);
                     }
@@ -399,7 +422,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).saveSEBIMtfOTP(cTradexmlfile, tcMachineIP, tcDoneAt);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.saveSEBIMtfOTP(cTradexmlfile, tcMachineIP, tcDoneAt);
                     }
@@ -441,7 +466,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDematShareDeletion(client.CurrentUserObj).SavePooltoPooltransfer(tcXmlFilename, tdExecutiondate, tdTransactionDate, tcClientCode, tcScripCode, tcOptionType);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.SavePooltoPooltransfer(tcXmlFilename, tdExecutiondate, tdTransactionDate, tcClientCode, tcScripCode, tcOptionType);
                     }
@@ -478,7 +505,12 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The ref argument fills RoleButtonArrey, but this path does not copy it
+                        // into RoleButton, so in two-tier mode the event reports whatever
+                        // RoleButton held before this call.
+                        completion.mResult = new BLL.bllPledgeCharges(client.CurrentUserObj).getPledgeChargesDetail(ref client.RoleButtonArrey);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         // In remote mode the out parameter writes RoleButton directly, and Raise
                         // reads that value.
@@ -520,7 +552,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllPledgeCharges(client.CurrentUserObj).ExProcPldgeeCharges(vGetWriteOffExProcExeParm);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.ExProcPldgeeCharges(vGetWriteOffExProcExeParm);
                     }
@@ -557,7 +591,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllLDClassLibrary(client.CurrentUserObj).getDepository(Dpcode);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.getDepository(Dpcode);
                     }
@@ -598,7 +634,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllNBFCValuation(client.CurrentUserObj).getSEBQtrlySummary(tnConsiderassettle, tnIgnoreinstitution, tnIgnoreSubbroker, tnIgnoreclientwithzero);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.getSEBQtrlySummary(tnConsiderassettle, tnIgnoreinstitution, tnIgnoreSubbroker, tnIgnoreclientwithzero);
                     }
@@ -636,7 +674,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllTurnoverChargesRefund(client.CurrentUserObj).bllTurnoverChargesRefundFill(tcOption);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.getTurnoverChargesDetails(tcOption);
                     }
@@ -683,7 +723,12 @@ namespace FenraTo.DayToDayProxy {
                 completion.dpFileSave = string.Empty;
                 completion.CsvFileName = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The ref fields are handed to the business layer in this order, which
+                        // differs from the remote signature on the next path; keep each name
+                        // paired with its field.
+                        completion.mResult = new BLL.bllTurnoverChargesRefund(client.CurrentUserObj).getTurnChargesRefund(TurnChargesRefund, ref completion.tcOutputfile, ref completion.SaveFile, ref completion.jvSaveFileMsg, ref completion.jvFileSave, ref completion.dpFileSave, ref completion.CsvFileName);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         // The remote proxy takes the outputs first and TurnChargesRefund last.
                         completion.mResult = remote.getTurnoChargesRefundDetails(out completion.tcOutputfile, out completion.SaveFile, out completion.jvSaveFileMsg, out completion.jvFileSave, out completion.dpFileSave, out completion.CsvFileName, TurnChargesRefund);
@@ -732,7 +777,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllTurnoverChargesRefund(client.CurrentUserObj).GetProductBrokerage(TurnChargesRefund);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.getProductFOBrokerage(TurnChargesRefund);
                     }
@@ -768,7 +815,9 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDeliveryRequest(client.CurrentUserObj).getBranchList();
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.getBranchList();
                     }
@@ -807,7 +856,11 @@ namespace FenraTo.DayToDayProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (anfv.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (anfv.TwoTier) {
+                        // ClientName and BranchCode are passed in this order to both paths; they
+                        // are both strings, so the compiler will not catch a swap.
+                        completion.mResult = new BLL.bllDeliveryRequest(anfv.CurrentUserObj).getClientList(ClientName, BranchCode);
+                    } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         completion.mResult = remote.getClientList(ClientName, BranchCode);
                     }

@@ -35,7 +35,12 @@ namespace FenraTo.DayToDayProxy
                     // a WCF client made by ServiceFactory. Both paths must fill the same three
                     // values so the event args look the same either way.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Locally the two messages are ref arguments placed after the inputs. The
+                        // service signature takes them as out parameters placed first, so the
+                        // argument order differs between the two branches.
+                        mResult = new BLL.bllDeliveryRequest(this.CurrentUserObj).getClient(ClientCode, BranchCode, OptionCalled, ref ClientExistMessage, ref TransDateCheck);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -77,7 +82,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDeliveryRequest(this.CurrentUserObj).getDPCodes(ClientCode);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -113,7 +120,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDeliveryRequest(this.CurrentUserObj).getDeliveryRequest(ClientCode, transactiondate, PanNumber, tnEntirerefno, tcReferencenumber);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -147,7 +156,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDeliveryRequest(this.CurrentUserObj).InsertUpdateDeliveryRequest(deliveryParameter, deliveryRequest);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -182,7 +193,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllNBFCtoSecurities(this.CurrentUserObj).getSecuritytoNBFC(nbfc);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -217,7 +230,16 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local layer fills RoleButtonArrey by ref. Because it is an instance
+                        // field, every call on this instance shares it.
+                        mResult = new BLL.bllShortageAllocation(this.CurrentUserObj).getInterMktShort(SettlementFilter, Exchange, BookType, Settlement, ref this.RoleButtonArrey);
+
+                        // This builds a new list from the array so that RoleButton has one type on
+                        // both paths. On failure neither field is touched, and they keep the
+                        // values from the previous call.
+                        this.RoleButton = new List<string>(this.RoleButtonArrey);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -257,7 +279,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllShortageAllocation(this.CurrentUserObj).ExportIntMktShort(FileName);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -290,7 +314,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllNBFCValuation(this.CurrentUserObj).getSebiMtfSqrOff(tnProductcode, tcProducttype, tdTransactiondate, tdLedgerdate, tnOnlyproductcr, OptionName, tnMtfvalfactor, tnManualvalfactor, tdPreviousDt);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -323,7 +349,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllNBFCValuation(this.CurrentUserObj).setSebiMtfSqrOff(tcFileName, tcExchangecode, tcBooktypecode, tcExchangeOperation, tcBooktype, tcProducttype, tdTransactiondate, tnSettlement, tnProductcode, tcSqExchangecode, tcSqExchangeOperation);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -356,7 +384,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBeneficiaryDivAllocation(this.CurrentUserObj).getipoallocation(tnDatasessionid, tcExchangecode, tcBooktypecode, tnSettlement, tcDp29file, tdTransactiondate, tcBooktype, tcExchangeOperation, IsNsdl, IsDP28file);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -389,7 +419,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBeneficiaryDivAllocation(this.CurrentUserObj).saveipoalloc(tcExchcode, tcBooktypecode, tnSettlement, tcScripcode, tcXmlFile, tdTransactiondt, tnMarketrate);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -422,7 +454,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).ExProcTurnbrokrestoremktproc(tcOption, tcxmlfile, tdTrandate, tnOptionpremiumcheck, tnIgnorecustodiantrad, tnManualoverride, tnOnlyInst, tcOptionType);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -455,7 +489,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getProduct();
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -488,7 +524,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).UpdateBulkbrokerage(tcXmlfilename, tdTransactiondate, tlProductchange, tnProductcode, tlCashSegment, tlClientcodechange, tcClientcode);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -521,7 +559,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getBulkbrokeragedet(tcXmlfilename, tnBrokerage, tcBroktype, tcOptionname, tcBrokcode, tdTransactiondate, tlProductchange, tnProductcode, tlCashSegment, tlClientcodechange, tcClientcode);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -553,7 +593,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).getLotbrok(tcXmlfile, tnBrokerageamount);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -585,7 +627,9 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstitutionalsumm(this.CurrentUserObj).setLotbrok(tcXmlfile);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
@@ -624,7 +668,12 @@ namespace FenraTo.DayToDayProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Locally the two extra outputs are ref arguments placed between the
+                        // inputs. On the service they are out parameters placed first.
+                        mResult = new BLL.bllNBFCValuation(this.CurrentUserObj).NonEligibleScrips(tnProductcode, tcProducttype, tdTransactiondate, tcExchangecode, tcBooktype,
+                        tcBooktypecode, tnSettlement, tcExchangeOperation, ref tcOutputfile, tnOdinfile, ref vFileDetail);
+                    }
                     else
                     {
                         DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();

@@ -93,7 +93,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).GetImportHairCut(tcFilename, tcExchange, tdTransactionDate, tnImpTZScrip, lcmainfilename, tnApprovedScrip, tnmutualver, inapplytopledgescrips);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -127,7 +127,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getExchangeMaster();
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -161,7 +161,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).Ftodinvar(tcFilename, tcOperation, tnAddpercentage, tnAddVarToCurrent);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -196,7 +196,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.BLLPaymentImport(CurrentUserObj).PaymentImport(_Result, tcOptionName, ref nBatchNo, PayDetFileName, icmainfilename, tcPayxmlFile, tlReversepayment, tbFileterd);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -230,7 +230,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportBankMICR(CurrentUserObj).GetImportHairCut(tcFilename);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -264,7 +264,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).GetImportPhysicalClient(tcFilename, tcfirmname);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -298,7 +298,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).getOdinwebcontactlist(tcfirmnumber, tcContactfile, tcBlankemailaddress, tcBlankmobilenumber, tdDateofbirth, tnEntiredate, tdStartdate, tdEnddate);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -332,7 +332,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).getOdin2faexport(tcFirmnumber, tnEntiredate, tdStartdate, tdEnddate, tnVendornumber, tnLoginLevel);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -366,7 +366,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).getFirmforODIN();
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -400,7 +400,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllPaymentReqImport(CurrentUserObj).getPaymentRequestImport(tcFilename, tnIgnorepay, lcmainfilename);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -434,7 +434,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).Bankmapping(tcFilename, tcFirmnumber, tcOdinResponsefile, tnIncludedormant, tcFormOption, tdStartdate, tdEnddate, tnOnlymodified);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -468,7 +468,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllClientUpdationMaster(CurrentUserObj).UpdateClientMaster(tcFileName, tcBulkUpdateOption, "");
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -502,7 +502,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getImpotSpiceReversal(tcFilename, tcOptionType, tcExchange, tcOperation, tcSegmentPer, tnSpanShot, tdTransDt);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -537,7 +537,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getDpDetails();
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -573,7 +573,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new BLL.bllImportHairCut(CurrentUserObj).getPOARegistration(tcExchange, tcDpId, tcPOAId, tcSpicePOAFile, ref vFileDetail, tcOptionType, tcDDPIclient);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -607,7 +607,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getRCBCLMaster();
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -644,7 +644,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getRCBDLConversion(tcFilename, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcDepository, tcExchangeOperation, tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tcFiletoimport, ref vFileDetail, tdPayoutdate);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -682,7 +682,9 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getNSEPrnFile(tcFilename, tcExchangecode, 
+                            tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcExchangeOperation, tcFiletype, 
+                            tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tcCdslFiletoimport, tcNsdlFiletoImport, ref vFileDetail, tdPayoutdate);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -718,7 +720,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getARBDLConversion(tcFilename, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcDepository, tcExchangeOperation, tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tcFiletoimport, tdPayoutDate, ref vFileDetail);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -756,7 +758,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getNSESqOffConversion(tcFilename, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, ref tcFileimport, ref vFileDetail, tnIgnoreStt);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -791,7 +793,7 @@ namespace FenraTo.ImportProxy
                 {
                       ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).CheckTradeRole(strRoleName);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -826,7 +828,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getSeriesBankDetails();
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -863,7 +865,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getExtBankFileInterface(tcFilename, tcSeries, tcBankcode, tcExchange, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tnAngleselection, tnIgnoreThirdpartychq, tcFiletype, tcBanktype, tnProductcode, tcFiletoimport, ref vFileDetail, tcMainFilename, tnAccountnumberpluscode, tnPurpose);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -900,7 +902,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getBenInformation(tdBenStkDate, tnAngleSelection, tcFiletoimport, tnBenexchange, tcFirmfilter, vOptionType, tcExchange, ref vFileDetail);
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -936,7 +938,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getFirmMaster();
                     else
                     {
                            _ImportClient = ServiceFactory.CreateImportClient();
@@ -973,7 +975,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                      if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getArbitrageClients(tnAngleSelection, tdCloseoutdate, tcFohavingfilter, tcExchangecode, tcBooktypecode, tnSettlement);
                      else
                      {
                            _ImportClient = ServiceFactory.CreateImportClient();
@@ -1010,7 +1012,7 @@ namespace FenraTo.ImportProxy
                     ImportService _ImportClient;
 
                      if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getClearingMembers(tnSimplymergefile, tdCloseoutdate, tcExchangecode, tcBooktypecode, tnSettlement, tcPs03file, tcPs04file);
                      else
                      {
                              _ImportClient = ServiceFactory.CreateImportClient();
@@ -1047,7 +1049,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                       if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getFOBanScripExport(tcMarketfile, tcBannedfile, tcOperation, tdTransactiondate, ref vFileDetail);
                       else
                       {
                               _ImportClient = ServiceFactory.CreateImportClient();
@@ -1086,7 +1088,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                      if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllImportHairCut(CurrentUserObj).Omnenowderivativesbanned(tcMarketfile, tcBannedfile, tcOperation, ref tcBannedscrips, tdTransactiondate, ref tcUnbannedscrips, tlOmnesysfile, tcExchangecode, ref vFileDetail);
                     else
                     {
                           _ImportClient = ServiceFactory.CreateImportClient();
@@ -1123,7 +1125,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                      if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult = new BLL.bllImportHairCut(CurrentUserObj).getImportEKYC(vgetEKYCImport, tcModified, tcCalledFrom);
                      else
                      {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -1158,7 +1160,7 @@ namespace FenraTo.ImportProxy
                     ImportService _ImportClient;
 
                      if (TwoTier)
-                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                         mResult= new BLL.bllLDClassLibrary(CurrentUserObj).GetRolesDetails(AddRole, EditRole, DeleteRole);
                      else
                      {
                              _ImportClient = ServiceFactory.CreateImportClient();

@@ -142,7 +142,7 @@ namespace FenraTo.MISReportProxy {
                     // branches must return the same Model.clsZipFile shape, because subscribers
                     // cannot tell which path ran.
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.BLLSettlementDetails(CurrentUserObj).getSettlementDetails(tcDateCategory, tdTransactionDate, tcSegment);
                     else
                     {
 
@@ -191,7 +191,7 @@ namespace FenraTo.MISReportProxy {
                     // signature change must be applied to the local call and the proxy call
                     // together.
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.BLLClientLedger(CurrentUserObj).SebiReportSave(TransDate, PayinDate, ModeofSettle, TotalClient, lcFileName, tdVoucherDate, BatchNo);
                     else
                     {
 
@@ -232,7 +232,7 @@ namespace FenraTo.MISReportProxy {
                     // Local path uses BLLClientLedger with CurrentUserObj; remote path uses a new
                     // proxy. Either way a Model.clsZipFile or null comes back.
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.BLLClientLedger(CurrentUserObj).getClientLedgerAndStockClearanceDetails();
                     else
                     {
 
@@ -277,7 +277,7 @@ namespace FenraTo.MISReportProxy {
                     // argument added or reordered must be changed in the remote call below as
                     // well.
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.BLLClientLedger(CurrentUserObj).fundsecflushout(tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tcLedgerFilter, tdTodaydate, tnAngleselection, tcClientFilter, tcCollateralFilter, tcDbfalias, tnScripvarmargin, tnClearbalance, tnEntireexchange, tdMarketdate, tdPoadate, tdMaxdate, tnIgnoreIlliquid, tnCloseout, tnAdditionalmargin, tcDatacriteria, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnIncludemargin, tnExcludefo, tnSetoff, tcExchangecode, interestAbove, tnIgnoreHaircut, tnClearstocks, Collateraladd, tnStocktimes, tnEntirebank, tcBankcode, tnIgnorespanmaster, tnIgnoreInstitution, tnIngoreInactiveClient, tnConsideralldone, tnProcessall, tnIncludeTurnover, tdIlliquiddate, tnIgnoresebimtfclient, tnTotaldays, tnIgnoreProaccounts, tnIgnoreSebimtfproduct, tnPledgeignore, tdPledgedate, tnExcludeFutureoffmarket, tnIgnoreAdhoc, tnMaximumretentionamount, tnIgnorecusaaccount, tnZeroAccount, tdSettlementdate, tnOnlycreditaccount, tnAdditionalpercentage, tdPayindate);
                     else
                     {
 
@@ -318,7 +318,7 @@ namespace FenraTo.MISReportProxy {
                     // Arguments go to BLLClientLedger.fundsecannexure in declaration order; the
                     // remote call below must stay in the same order.
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.BLLClientLedger(CurrentUserObj).fundsecannexure(tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tcLedgerFilter, tdTodaydate, tnAngleselection, tcClientFilter, tcCollateralFilter, tcDbfalias, tnScripvarmargin, tnClearbalance, tnEntireexchange, tdMarketdate, tdPoadate, tdMaxdate, tnIgnoreIlliquid, tnCloseout, tnAdditionalmargin, tcDatacriteria, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnIncludemargin, tnExcludefo, tnSetoff, tcExchangecode, interestAbove, tnIgnoreHaircut, tnConsideralldone, tdPayindate, tnApplyhaircuttorelstock, tnBatchnumber, tdIlliquiddate, tnIgnoreSebimtfproduct, tnIgnoreAdhoc, tdSettlementdate, tnIgnorespanmaster);
                     else
                     {
 

@@ -36,7 +36,9 @@ namespace FenraTo.MISReportProxy {
                             // TwoTier decides between in-process execution and a remote call. Both
                             // branches must take the same arguments in the same order, so a change
                             // to one signature has to be mirrored in the other.
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                mResult = new BLL.BLLClientLedger(this.CurrentUserObj).clifundsecflushout(tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tcLedgerFilter, tdTodaydate, tnAngleselection, tcClientFilter, tcCollateralFilter, tcDbfalias, tnScripvarmargin, tnClearbalance, tnEntireexchange, tdMarketdate, tdPoadate, tdMaxdate, tnIgnoreIlliquid, tnCloseout, tnAdditionalmargin, tcDatacriteria, tcFinancialyear, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnIncludemargin, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tcClientcode, tcBranchcode, tnIgnoreHaircut, tdIlliquiddate, tnIgnoreSebimtfproduct, tdPayindate);
+                            }
                             else {
                                 // A new client is created for every call instead of reusing this
                                 // instance. That keeps each background call on its own channel, so
@@ -83,7 +85,13 @@ namespace FenraTo.MISReportProxy {
                         // number is assigned.
                         int tnBatchnumber = 0;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                // The local layer takes the batch number by ref in the middle of
+                                // its argument list, while the remote proxy takes it as the
+                                // leading out parameter. Argument order differs between the two
+                                // paths and must not be aligned by position.
+                                mResult = new BLL.BLLClientLedger(this.CurrentUserObj).findemexport(tdVoucherdate, tdStartdate, lcFileName, tcSeriescode, tcSeriestag, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcCashbankcode, tcExchangecode, tnCqddno, tdTodaydate, tdPoadate, tdMarketDate, tcDatacriteria, tnClearstocks, tnCollateralAdd, tnApplyHaircut, IsBradeLin, tnLowestratefirst, tnConsideralldone, tnScripvarmargin, tnRtgsgeneratechequeno, tnIgnoreinactive, tcCliTransferfile, ref tnBatchnumber, tdIlliquiddate, tnIgnoreSebimtfproduct, tnPledgeignore, tdPledgedate, tnExcludeFutureoffmarket, tnUppersideqty, tnTransfertodefault, tnIgnorecusaaccount, tdPayindate, tnUsecommonsequence);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 // The out parameter comes first here because the proxy places
@@ -122,7 +130,12 @@ namespace FenraTo.MISReportProxy {
                         Model.clsZipFile mResult = null;
                         int tnBatchnumber = 0;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                // The fileName list is handed to the local layer directly, so that
+                                // layer sees the caller's list object; anything the caller changes
+                                // after this call starts is visible to the running export.
+                                mResult = new BLL.BLLClientLedger(this.CurrentUserObj).BradeLinfindemexport(lcFileName, tdStartdate, tcBenholdingxmlfile, tcExchangecode, tdVoucherdate, tdTodaydate, tdPoadate, tdMarketdate, tcDatacriteria, tnClearstocks, tnCollateraladd, tnApplyhaircut, tnConsideralldone, tnScripvarmargin, fileName, ref tnBatchnumber, tdIlliquiddate, tnIgnoreSebimtfproduct, tnPledgeignore, tdPledgedate, tnExcludeFutureoffmarket, tnIgnorecusaaccount, tdPayindate);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 // Remote path: batch number as the leading out parameter, matching
@@ -158,7 +171,13 @@ namespace FenraTo.MISReportProxy {
                         // list.
                         System.Collections.Generic.List<string> Result = null;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                // The local result is copied into a new List, so the handler never
+                                // holds the business layer's own collection. If the local call
+                                // returns null, the List constructor throws ArgumentNullException,
+                                // which is reported through the event like any other failure.
+                                Result = new System.Collections.Generic.List<string>(new BLL.BLLClientLedger(this.CurrentUserObj).lastchequenoAndShowCash(tcAccounttype, tcCashbankcode, tcSeriescode, tnVoucherno));
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 // The remote path returns the proxy's list without copying it.
@@ -191,7 +210,9 @@ namespace FenraTo.MISReportProxy {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                mResult = new BLL.BLLClientLedger(this.CurrentUserObj).getSettlementmaster(tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 mResult = client.getSettlementmaster(tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate);
@@ -227,7 +248,11 @@ namespace FenraTo.MISReportProxy {
                         // empty body instead of null.
                         string messageBody = string.Empty;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                // Local path passes messageBody by ref, positioned after
+                                // DematTranDate.
+                                mResult = new BLL.BLLClientLedger(this.CurrentUserObj).getLetterTheme(tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tcLedgerFilter, tdTodaydate, tnAngleselection, tcClientFilter, tcCollateralFilter, tcDbfalias, tnScripvarmargin, tnClearbalance, tnEntireexchange, tdMarketdate, tdPoadate, tdMaxdate, tnIgnoreIlliquid, tnCloseout, tnAdditionalmargin, tcDatacriteria, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnIncludemargin, tnExcludefo, tnSetoff, tcExchangecode, interestAbove, tnIgnoreHaircut, tdVoucherDate, tnConsideralldone, addCollateral, benHolding, DematTranDate, ref messageBody, tnLowestratefirst, tlFinanceIncludemarginaccount, tnApplyhaircuttorelstock, tnPrintFinStat, tnPrintDematStat, tnBatchnumber, tdIlliquiddate, tnIgnoreSebimtfproduct, tnIncludepreviousyear, tnIgnoreAdhoc, tdSettlementdate, tnIgnorespanmaster);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 // Remote path receives messageBody as the leading out parameter.
@@ -260,7 +285,9 @@ namespace FenraTo.MISReportProxy {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                mResult = new BLL.BLLClientLedger(this.CurrentUserObj).getExchangeDetails();
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 mResult = client.getExchangeDetails();
@@ -293,7 +320,9 @@ namespace FenraTo.MISReportProxy {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).GetExchangeDetails();
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 mResult = client.getExchangeDetailsWithBookType();
@@ -326,7 +355,11 @@ namespace FenraTo.MISReportProxy {
                         double Total = 0d;
                         double TotalRecords = 0d;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                // Total is filled by ref locally and by out remotely. The returned
+                                // value goes to TotalRecords.
+                                TotalRecords = new BLL.BLLClientLedger(this.CurrentUserObj).FinDemExportProgress(ref Total);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 // A fresh client per poll means repeated polling opens a new
@@ -360,7 +393,9 @@ namespace FenraTo.MISReportProxy {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).ExecuteGetLayoutLetter(reportCode, reportName);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 mResult = client.GetLayout(reportCode, reportName);
@@ -391,7 +426,9 @@ namespace FenraTo.MISReportProxy {
                         System.Exception _Exception = null;
                         Model.clsZipFile mResult = null;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).GetLayoutStreamLetter(reportCode, reportName);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 mResult = client.GetLayoutStream(reportCode, reportName);
@@ -424,7 +461,11 @@ namespace FenraTo.MISReportProxy {
                         System.Exception _Exception = null;
                         string mResult = null;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                // The local method name SaveLaoyout is spelled as the business
+                                // layer defines it.
+                                mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).SaveLaoyout(path);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 mResult = client.SaveLayout(path);
@@ -456,7 +497,9 @@ namespace FenraTo.MISReportProxy {
                         System.Exception _Exception = null;
                         string mResult = null;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).UpdateLayout(path);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 mResult = client.UpdateLayout(path);
@@ -488,7 +531,9 @@ namespace FenraTo.MISReportProxy {
                         System.Exception _Exception = null;
                         string mResult = null;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).DeleteLayout(layout);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 mResult = client.DeleteLayout(layout);
@@ -520,7 +565,9 @@ namespace FenraTo.MISReportProxy {
                         System.Exception _Exception = null;
                         string mResult = null;
                         try {
-                            if ((this.TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                            if ((this.TwoTier)) {
+                                mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).SaveMailBody(MailBody, reportCode);
+                            }
                             else {
                                 MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                                 mResult = client.SaveMailBody(MailBody, reportCode);

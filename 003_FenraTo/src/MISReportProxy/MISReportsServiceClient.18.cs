@@ -63,7 +63,12 @@ namespace FenraTo.MISReportProxy {
                     // goes through a fresh service channel. Both paths must take the same
                     // arguments and return the same result type, or subscribers would see
                     // different data depending on deployment.
-                    if (this.asky.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.asky.TwoTier) {
+                        // The local call takes one more leading argument than the service call,
+                        // passed here as an empty string. The other arguments keep the same order
+                        // as the channel call.
+                        c.mResult = new FenraTo.BLL.BLLClientLedger(asky.CurrentUserObj).InsertClientTransfer("", fileName, tcExchange, tcSettlement, tdTransactionDate, tnUniqueMenuID);
+                    }
                     else {
                         // A new channel is made for every run, so this worker depends on no
                         // channel state held by the client object.
@@ -152,7 +157,12 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (aslc.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (aslc.TwoTier) {
+                        // The parameter order must match the channel call below exactly. All six
+                        // values are doubles, so a swapped pair still compiles but silently
+                        // changes the report.
+                        c.mResult = new FenraTo.BLL.BLLFranchiseeMISRpt(aslc.CurrentUserObj).Fambrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.Fambrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
@@ -213,7 +223,11 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (aslg.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (aslg.TwoTier) {
+                        // The local and remote calls take identical arguments, and the dates are
+                        // forwarded as given without any range check.
+                        c.mResult = new FenraTo.BLL.BLLFranchiseeMISRpt(aslg.CurrentUserObj).Robrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.Robrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
@@ -258,7 +272,11 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (aslk.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (aslk.TwoTier) {
+                        // Here the local path calls getMasterDetails while the service path calls
+                        // getMisMasterDetails. Both are expected to return the same model.
+                        c.mResult = new FenraTo.BLL.BLLFranchiseeMISRpt(aslk.CurrentUserObj).getMasterDetails();
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.getMisMasterDetails();
@@ -309,7 +327,11 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (aslo.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (aslo.TwoTier) {
+                        // Locally this calls ExecuteGetLayout, while remotely the operation is
+                        // GetLayoutGrid.
+                        c.mResult = new FenraTo.BLL.bllLDClassLibrary(aslo.CurrentUserObj).ExecuteGetLayout(reportCode, reportName, cSoftwaretype);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.GetLayoutGrid(reportCode, reportName, cSoftwaretype);
@@ -360,7 +382,9 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asls.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asls.TwoTier) {
+                        c.mResult = new FenraTo.BLL.bllLDClassLibrary(asls.CurrentUserObj).GetLayoutStream(reportCode, reportName, cSoftwaretype);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.GetLayoutStreamGrid(reportCode, reportName, cSoftwaretype);
@@ -410,7 +434,11 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (aslw.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (aslw.TwoTier) {
+                        // The local method name is spelled differently from the service operation.
+                        // Both lead to the same save.
+                        c.mResult = new FenraTo.BLL.bllLDClassLibrary(aslw.CurrentUserObj).SaveLaoyoutGrid(fileName);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.SaveLayoutGrid(fileName);
@@ -457,7 +485,9 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asma.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asma.TwoTier) {
+                        c.mResult = new FenraTo.BLL.bllLDClassLibrary(asma.CurrentUserObj).DeleteLayout(fileName);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.DeleteLayoutGrid(fileName);
@@ -514,7 +544,11 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asme.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asme.TwoTier) {
+                        // Locally this is getCtclMaster; remotely it is CTCLTerminalBrok. The
+                        // argument lists match.
+                        c.mResult = new FenraTo.BLL.BLLCTCLTerminalBrok(asme.CurrentUserObj).getCtclMaster(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.CTCLTerminalBrok(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
@@ -563,7 +597,11 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asmi.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asmi.TwoTier) {
+                        // The order of the two filters matters: both are strings, so swapping them
+                        // still compiles but changes the lookup.
+                        c.mResult = new FenraTo.BLL.BLLCTCLTerminalBrok(asmi.CurrentUserObj).getMasterDetails(lcProductFirmFilter, lcBranchFirmFilter);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.getCTCLMasterDetails(lcProductFirmFilter, lcBranchFirmFilter);
@@ -620,7 +658,9 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asmm.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asmm.TwoTier) {
+                        c.mResult = new FenraTo.BLL.BLLFranchiseeMISRpt(asmm.CurrentUserObj).Familycrossmonth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.Familycrossmonth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
@@ -671,7 +711,9 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asmq.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asmq.TwoTier) {
+                        c.mResult = new FenraTo.BLL.BLLDalvezoInterface(asmq.CurrentUserObj).DalvezoInterface(tcFirmNumber, tdStartDate, tdEndDate);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.DalvezoInterface(tcFirmNumber, tdStartDate, tdEndDate);
@@ -722,7 +764,9 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asmu.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asmu.TwoTier) {
+                        c.mResult = new FenraTo.BLL.BLLDalvezoInterface(asmu.CurrentUserObj).ExportDalvezoInterface(tcFirmNumber, tdStartDate, tdEndDate);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.ExportDalvezoInterface(tcFirmNumber, tdStartDate, tdEndDate);
@@ -771,7 +815,9 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asmy.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asmy.TwoTier) {
+                        c.mResult = new FenraTo.BLL.BLLSettlementDetails(asmy.CurrentUserObj).GetDataCategory();
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.getDataCategory();
@@ -818,7 +864,11 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asnc.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asnc.TwoTier) {
+                        // The local method name differs from the service operation DownloadZip.
+                        // Both take only the file name.
+                        c.mResult = new FenraTo.BLL.bllLDClassLibrary(asnc.CurrentUserObj).DownloadFileBll(FileName);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.DownloadZip(FileName);
@@ -885,7 +935,11 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asng.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asng.TwoTier) {
+                        // This must stay in step with the channel call below, because a reordered
+                        // double still compiles.
+                        c.mResult = new FenraTo.BLL.BLLFranchiseeMISRpt(asng.CurrentUserObj).Fambreakupbrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.Fambreakupbrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
@@ -942,7 +996,9 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asnk.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asnk.TwoTier) {
+                        c.mResult = new FenraTo.BLL.BLLIntroducerMISRpt(asnk.CurrentUserObj).Introbrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.Introbrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
@@ -1009,7 +1065,11 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asno.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asno.TwoTier) {
+                        // All six doubles are positional, so their order here and in the channel
+                        // call must match.
+                        c.mResult = new FenraTo.BLL.BLLIntroducerMISRpt(asno.CurrentUserObj).Introbrokcompmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.Introbrokcompmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
@@ -1066,7 +1126,9 @@ namespace FenraTo.MISReportProxy {
                 c._Exception = null;
                 c.mResult = null;
                 try {
-                    if (asns.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (asns.TwoTier) {
+                        c.mResult = new FenraTo.BLL.BLLIntroducerMISRpt(asns.CurrentUserObj).Introcrossmonth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                    }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
                         c.mResult = channel.Introcrossmonth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);

@@ -38,7 +38,9 @@ namespace FenraTo.MISReportProxy {
                     // TwoTier decides per call whether the report is built in-process by the
                     // business layer or fetched from the remote service. Both branches must return
                     // the same zipped result type so the handler cannot tell them apart.
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BLLIntroducerMISRpt(Client.CurrentUserObj).Introbreakupbrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
+                    }
                     else {
                         // A new service client is made for every call rather than reusing this
                         // one.
@@ -152,7 +154,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BLLValtetoScheduler(Client.CurrentUserObj).getValtetoScheduler(tcDatacriteria, tcFirmfilter, tdPoadate, tcStockfile, tcPoafile, tcFilepath, tcFirmnumber, tcFinancialyear, tcExportdatafor, tnPoaSeperateFile, tnTodelben, tnPoaseperatefile, tnIgnoresales, tnVarmargin, tnCreditforsalehaircut, tcVersioncontrol, tnBranchsort, tnEntirestock, tnExternalpoa, tnDeducttodayqty, tnStocklogic, tnCfshaircut, tnNriclearstocks, 0, tnIgnoreprovider, tnPersonalhaircut, tnIncludemarginstock, tnIscollateral, tnCostaverageprice, tnIgnoreSebimtfmarginstock, tnStockbifurcation, tnGlobalaverageprice, tnPortfolioprice, tnPoabankseperatefile, tnPoabankhaircut, tnClearstocksfornonpoa, tnAboveage, tnVaratcfhaircut, tnPledgeinvocation, tcExchangeoperation, tdTransactiondate, tnIgnoreofferforbuy, tdTranminusdate, tnPledgenosell, tnIncludenonpoa, tnIgnorecusastocks, tnSarsforsalehaircut, tdEndTransactiondate, tnIncludenonpoafreestocks, tnIgnoreSebimtf, tnOnlybencusaccount, tnFastmethod);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.getValtetoScheduler(tcDatacriteria, tcFirmfilter, tdPoadate, tcStockfile, tcPoafile, tcFilepath, tcFirmnumber, tcFinancialyear, tcExportdatafor, tnPoaSeperateFile, tnTodelben, tnPoaseperatefile, tnIgnoresales, tnVarmargin, tnCreditforsalehaircut, tcVersioncontrol, tnBranchsort, tnEntirestock, tnExternalpoa, tnDeducttodayqty, tnStocklogic, tnCfshaircut, tnNriclearstocks, tnIgnoreprovider, tnPersonalhaircut, tnIncludemarginstock, tnIscollateral, tnProductenabled, tnCostaverageprice, tnIgnoreSebimtfmarginstock, tnStockbifurcation, tnGlobalaverageprice, tnPortfolioprice, tnPoabankseperatefile, tnPoabankhaircut, tnClearstocksfornonpoa, tnAboveage, tnVaratcfhaircut, tnPledgeinvocation, tcExchangeoperation, tdTransactiondate, tnIgnoreofferforbuy, tdTranminusdate, tnPledgenosell, tnIncludenonpoa, tnIgnorecusastocks, tnSarsforsalehaircut, tdEndTransactiondate, tnIncludenonpoafreestocks, tnIgnoreSebimtf, tnOnlybencusaccount, tnFastmethod);
@@ -207,7 +211,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BLLOutSourceStatic(Client.CurrentUserObj).getOutSourceStatic(tcfirmnumber, tdFromdate, tdTodate, tncommodity, tcImportClientList);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.OutSourceStatic(tcfirmnumber, tdFromdate, tdTodate, tncommodity, tcImportClientList);
@@ -250,7 +256,9 @@ namespace FenraTo.MISReportProxy {
                 try {
                     // The local path calls GetFirm while the remote path calls GetFirmList. Both
                     // fill the same zipped result.
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BLLOutSourceStatic(Client.CurrentUserObj).GetFirm();
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.GetFirmList();
@@ -293,7 +301,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BLLOutSourceStatic(Client.CurrentUserObj).GetDate(tcfirmnumber, tdfromdate);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.GetTransactionlessdate(tcfirmnumber, tdfromdate);
@@ -339,7 +349,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BllOutSourceStaticSummary(Client.CurrentUserObj).getOutSourceStaticSummary(tcfirmnumber, tdFromdate, tdLessdate, tcFileformat, tnCommodity);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.OutSourceStaticSummary(tcfirmnumber, tdFromdate, tdLessdate, tcFileformat, tnCommodity);
@@ -387,7 +399,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BLLOutSourceStatic(Client.CurrentUserObj).getOutsourcefilewithnewformat(tcfirmnumber, tdFromdate, tdTodate, tncommodity, tcImportClientList, tnBounceContract, FileFormat);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.OutSourceStaticnewformat(tcfirmnumber, tdFromdate, tdTodate, tncommodity, tcImportClientList, tnBounceContract, FileFormat);
@@ -430,7 +444,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BLLDuplicateEntryReports(Client.CurrentUserObj).DuplicateMobile(tcFirmfilter, tnEntireFirm);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.DuplicateMobileDetails(tcFirmfilter, tnEntireFirm);
@@ -473,7 +489,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BLLDuplicateEntryReports(Client.CurrentUserObj).DuplicateEmail(tcFirmfilter, tnEntireFirm);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.DuplicateEmailDetails(tcFirmfilter, tnEntireFirm);
@@ -514,7 +532,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BLLDuplicateEntryReports(Client.CurrentUserObj).getMasterDetails();
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.FirmDetails();
@@ -556,7 +576,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.BLLDuplicateEntryReports(Client.CurrentUserObj).getHRRTReport(tdStartdate, tdEnddate);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.getHRRTReport(tdStartdate, tdEnddate);
@@ -598,7 +620,11 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The ref argument is a field on the shared client, so it is written on
+                        // the worker thread while other calls on the same client may also use it.
+                        outcome.mResult = new BLL.bllSpanInterestCalculation(Client.CurrentUserObj).SpanIntCalFillDetails(tcOptionType, ref Client.RoleButtonArrey);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // An out parameter is assigned by the service proxy before it returns. So
@@ -659,7 +685,10 @@ namespace FenraTo.MISReportProxy {
                 // Starts as empty rather than null, so a failed call reports an empty file name.
                 outcome.CsvFileName = string.Empty;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The local method takes the file name by ref as its last argument.
+                        outcome.mResult = new BLL.bllArbitrageInterest(Client.CurrentUserObj).Arbitrageinterest(tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tcFirmFilter, tcClientfilter, ref outcome.CsvFileName);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // The service proxy takes the file name as an out parameter in first
@@ -710,7 +739,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllArbitrageInterest(Client.CurrentUserObj).getInstturnbrokerage(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.getInstturnbrokerage(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
@@ -757,7 +788,11 @@ namespace FenraTo.MISReportProxy {
                 // count of 0.
                 outcome.count = 0;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The count is returned by ref into the Outcome, and the role buttons go
+                        // into the client's shared RoleButtonArrey.
+                        outcome.mResult = new BLL.bllClientRiskTemplate(Client.CurrentUserObj).GetClientRiskTemplate(RecordNum, AllRecords, ref outcome.count, ref Client.RoleButtonArrey);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // The remote proxy returns the count and the role buttons as out
@@ -803,7 +838,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllClientRiskTemplate(Client.CurrentUserObj).GetMarginType();
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.GetMarginType();
@@ -843,7 +880,9 @@ namespace FenraTo.MISReportProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllClientRiskTemplate(Client.CurrentUserObj).GetRiskID();
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         outcome.mResult = serviceClient.GetRiskID();

@@ -18,7 +18,9 @@ namespace FenraTo.MISReportProxy {
                     // Otherwise the call goes through a fresh remote report service client. Both
                     // branches must return the same shape, because the completion event does not
                     // say which path produced it.
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).SetClientRiskTemplate(RiskTemplateID, Risktemplatecode, RiskTemplateDetails, squareofftime, UserAction);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.SetClientRiskTemplate(RiskTemplateID, Risktemplatecode, RiskTemplateDetails, squareofftime, UserAction);
@@ -52,7 +54,11 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        // The local branch passes RoleButtonArrey by reference, while the remote
+                        // branch fills RoleButton through an out parameter.
+                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).GetRiskTemplateCode(ref RoleButtonArrey);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         // RoleButton is a field on this client instance, not a local, so the value
@@ -86,7 +92,9 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).GetRiskTemplateDetails();
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.GetRiskTemplateDetails();
@@ -115,7 +123,12 @@ namespace FenraTo.MISReportProxy {
                 string mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        // Argument order must stay identical to the remote call below. Several
+                        // adjacent parameters are plain strings, so a swap would compile and
+                        // silently store filters in the wrong place.
+                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).SetClientRiskDetails(ClientCode, Risktemplatecode, RiskTemplateDetails, squareofftime, UserAction, tcBranchfilter, tcFamilyfilter, tcRegionfilter, tcZonalfilter, tcDealerfilter, tcSubfamilyfilter, tcIntroducerfilter, tcRelatioshipfilter, tcTeamleaderfilter, SaveFlag, tnIgnoreswprovider, filename);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.SetClientRiskDetails(ClientCode, Risktemplatecode, RiskTemplateDetails, squareofftime, UserAction, tcBranchfilter, tcFamilyfilter, tcRegionfilter, tcZonalfilter, tcDealerfilter, tcSubfamilyfilter, tcIntroducerfilter, tcRelatioshipfilter, tcTeamleaderfilter, SaveFlag, tnIgnoreswprovider, filename);
@@ -145,7 +158,12 @@ namespace FenraTo.MISReportProxy {
                 int count = 0;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        // Locally the count is a ref argument placed after AllRecords. The remote
+                        // signature below takes it as an out argument in first position. Each call
+                        // site must follow its own callee's order.
+                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).GetClientRiskDetails(RecordNum, AllRecords, ref count, RecAddClient);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.GetClientRiskDetails(out count, RecordNum, AllRecords, RecAddClient);
@@ -174,7 +192,9 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).GetClientRiskDetailsBrowse();
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.GetClientRiskDetailsBrowse();
@@ -201,7 +221,9 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllBillFinancialDataCheck(CurrentUserObj).billplusfinance(dtStartDate, dtEndDate);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.billplusfinance(dtStartDate, dtEndDate);
@@ -228,7 +250,9 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllCashSegment(CurrentUserObj).GetStatusAndExchange(OptionName);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.GetStatusAndExchange(OptionName);
@@ -254,7 +278,9 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllOrderAssistCharges(CurrentUserObj).OrdAssistChrgDetails();
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.OrdAssistChrgDetails();
@@ -281,7 +307,9 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllOrderAssistCharges(CurrentUserObj).getOrderAssistcharges(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getOrderAssistcharges(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
@@ -310,7 +338,11 @@ namespace FenraTo.MISReportProxy {
                 int lnAllowOtherIncome = 0;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        // Locally the flag comes back through a ref argument after the option
+                        // type. Remotely it is an out argument placed before it.
+                        mResult = new BLL.BLLCrossMonth(CurrentUserObj).getCrossMonthDetails(_OptionType, ref lnAllowOtherIncome);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getCrossMonthDetails(out lnAllowOtherIncome, _OptionType);
@@ -340,7 +372,9 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.BLLCrossMonth(CurrentUserObj).getCrossmonth(tnEntireDate, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tnPreviousyear, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tcProductFilter, tnInclstkprice, tcSorting, OptType);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getCrossmonth(tnEntireDate, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tnPreviousyear, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tcProductFilter, tnInclstkprice, tcSorting, OptType);
@@ -368,7 +402,12 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        // The local logic is named getExtraCharges while the remote operation is
+                        // getExtraLevies. Both receive the same twenty-four arguments in the same
+                        // order.
+                        mResult = new BLL.BLLCrossMonth(CurrentUserObj).getExtraCharges(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tnEntireproduct, tnProductcode);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getExtraLevies(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tnEntireproduct, tnProductcode);
@@ -396,7 +435,11 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        // The argument order must match the remote getExtraLeviesDosFile call
+                        // below, including the two bool header flags gcSetupDate and gcSetupTime.
+                        mResult = new BLL.BLLCrossMonth(CurrentUserObj).getExtraChargesDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, lcClientCode, lcClientName, OptionType, tnReportOutput, tnEntireproduct, tnProductcode, tcBookTypeName, lcReportType);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getExtraLeviesDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, lcClientCode, lcClientName, OptionType, tnReportOutput, tnEntireproduct, tnProductcode, tcBookTypeName, lcReportType);
@@ -424,7 +467,12 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile mResult = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        // The local method is getCorssMonthDosFile and the remote one is
+                        // getCrossMonthDosFile. Both receive the same forty arguments in the same
+                        // order.
+                        mResult = new BLL.BLLCrossMonth(CurrentUserObj).getCorssMonthDosFile(tnEntireDate, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tnPreviousyear, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tcProductFilter, tnInclstkprice, p_XmlFileName, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, lcClientCode, lcClientName, OptionType, tnReportOutput);
+                    }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
                         mResult = mISReportsServiceClient.getCrossMonthDosFile(tnEntireDate, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tnPreviousyear, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirmFilter, tcProductFilter, tnInclstkprice, p_XmlFileName, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, lcClientCode, lcClientName, OptionType, tnReportOutput);

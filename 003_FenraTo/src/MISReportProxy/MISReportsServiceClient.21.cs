@@ -50,7 +50,10 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new bllLDClassLibrary(CurrentUserObj).getAdvanceSelection();
+
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -77,7 +80,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLLGetTurnOver(CurrentUserObj).GetTurnover(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tcFirmFilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchFilter, tcDbfalias, tcTransactiontype, OptType, tcSorting, tcProductFilter, tnEntireProduct, tnIncludeotherincome, tnTopXnumber, tnMethodtype, tcClientCode);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -104,7 +109,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLLGetTurnOver(CurrentUserObj).getTurnOverDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, p_XmlFileName, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, tcFirmFilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchFilter, OptType, tnReportOutput, tcProductFilter, tnEntireProduct, tnIncludeotherincome, tnTopXnumber, tnMethodtype);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -130,7 +137,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLLDelChk(CurrentUserObj).DosDelChkFileCreation(cZipFileName, calledFor, tnCopies, CompName, tcOutputFilename, tcTransactionDate);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -157,7 +166,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLLDelChk(CurrentUserObj).getDeliverybrokeragecheck(tcSettlementfilter);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -184,7 +195,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new bllDuplicateID(CurrentUserObj).GetBranch(lcOption);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -211,7 +224,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new bllDuplicateID(CurrentUserObj).GetDuplicateIDDosFile( lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, tnAngleselection, tnDatasessionid, tcBackend,tcDbfalias, tcMainstring,tcSubstring,p_xmlfile,lctxtfilename,tncopies,lctelnofen,p_OutputType);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -238,7 +253,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new bllDuplicateID(CurrentUserObj).GetDuplicateID( lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, tnAngleselection, p_OutputType);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -265,7 +282,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLLUsedUnusedCheque(CurrentUserObj).getusedunusedchequedetails();
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -292,7 +311,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLLUsedUnusedCheque(CurrentUserObj).getusedunusedDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -319,7 +340,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = Compressor.createZip(CsvFileName.Replace(".csv", ""), new string[] { bllBase.getDownloadPath() + CsvFileName });
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -346,7 +369,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new bllDebtCredtAgeing(CurrentUserObj).getMasterDetails(Option);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -375,7 +400,10 @@ namespace FenraTo.MISReportProxy {
                     string lcXmlFileName = string.Empty;
                     string tcSebiageingdate = string.Empty;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new bllDebtCredtAgeing(CurrentUserObj).getDebtCredtAnalysis(tnDatasessionid, tdTransactiondate, tcDatacriteria, tnTotaldays1, tnTotaldays2, tnTotaldays3, tcDbfalias, tnAngleselection, tnAmount, tcBackend, tnIgnorefirmnumber, tcMainstring, tcSubstring, tnTotaldays4, tnTotaldays5, tnTotaldays6, tnTotaldays7, tnTotaldays8, tnTotaldays9, tnTotaldays10, tnTotaldays11, tnTotaldays12, tdMarketDate, tdPoadate, tnAgeingasperLD, tcFirmfilter, tcActiveClients, ref p_Error, ref lcXmlFileName, ref RoleButtonArrey, ref tcSebiageingdate, tcColumnHeader, tnIncludepreviousyear);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -402,7 +430,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     string Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new bllDebtCredtAgeing(CurrentUserObj).DebtCrdtSave(p_Str, ref p_Error);
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();
@@ -457,7 +487,9 @@ namespace FenraTo.MISReportProxy {
                 {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new bllAuditDailyHit(CurrentUserObj).SoftwareType();
+                    }
                     else
                     {
                         Connectionobj = ServiceFactory.CreateMISReportsClient();

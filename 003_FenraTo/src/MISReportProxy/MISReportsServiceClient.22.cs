@@ -25,7 +25,9 @@ namespace FenraTo.MISReportProxy {
                     // TwoTier selects where the query runs. When true, the business layer runs in
                     // this process with the current user object. When false, the same query goes
                     // through the remote service.
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.bllAuditDailyHit(CurrentUserObj).EntireMenuOperatorLoaded(dtFromDate, dtToDate, cSoftwareType, cFiredFrom);
+                    }
                     else {
                         // A new service client is made for every call, so this remote request
                         // shares no channel state with the owner instance or with other requests.
@@ -60,7 +62,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.bllAuditDailyHit(CurrentUserObj).DailyHit(DailyHitParam);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getDailyHitData(DailyHitParam);
@@ -87,7 +91,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.bllExchOurComparision(CurrentUserObj).getExchOurCompareDetails();
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getExchCompInitialDetails();
@@ -113,7 +119,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.bllExchOurComparision(CurrentUserObj).ExchCompareDetails(ExchOurComparParam);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getExchourCompare(ExchOurComparParam);
@@ -139,7 +147,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.bllActualProLoss(CurrentUserObj).getActualProfitLoss(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmfilter, tdMarketdate);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getActualProfitLoss(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmfilter, tdMarketdate);
@@ -168,7 +178,11 @@ namespace FenraTo.MISReportProxy {
                 // null when the call fails before either branch assigns it.
                 string p_OutputType = string.Empty;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        // The local business layer returns the output type through a ref
+                        // parameter. It therefore needs the initialized p_OutputType above.
+                        result = new BLL.bllActualProLoss(CurrentUserObj).getDosActualProfitLoss(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmfilter, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, tdMarketdate, ref p_OutputType);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         // The remote proxy puts the output type first, as an out parameter. The
@@ -203,7 +217,11 @@ namespace FenraTo.MISReportProxy {
                 // reported alongside the main result.
                 Model.clsZipFile loUccDetails = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        // The local path fills loUccDetails through ref, while the remote path
+                        // below uses out. Both end up at index 1 of the event args.
+                        result = new BLL.bllAuditAcGeneralDtls(CurrentUserObj).getAuditAcGeneralDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, llCSVFile, ref loUccDetails);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getAuditAcGeneralDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, llCSVFile, out loUccDetails);
@@ -232,7 +250,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.bllAuditAcGeneralDtls(CurrentUserObj).getAuditMasterDtls();
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getAuditMasterDtls();
@@ -258,7 +278,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.BLLSimplyBuySell(CurrentUserObj).getBuySell(tdStartdate, tdEnddate, tdLedgerdate, Option);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getBuySell(tdStartdate, tdEnddate, tdLedgerdate, Option);
@@ -283,7 +305,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.BLLNetIncome(CurrentUserObj).getNetIncomeDetails();
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getNetIncomeDetails();
@@ -308,7 +332,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.BLLNetIncome(CurrentUserObj).getBranchIncome(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcFirmfilter);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getBranchIncome(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcFirmfilter);
@@ -333,7 +359,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.BLLAuditBrMismatch(CurrentUserObj).getAuditBranch();
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getAuditBranch();
@@ -360,7 +388,11 @@ namespace FenraTo.MISReportProxy {
                 // false, so subscribers must check Error to tell them apart.
                 bool result = false;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        // Saves the branch mismatch data named by tcBrMisMatchFile. The completion
+                        // event carries only the boolean outcome.
+                        result = new BLL.BLLAuditBrMismatch(CurrentUserObj).SaveAuditBranch(tcBrMisMatchFile);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.SaveAuditBranch(tcBrMisMatchFile);
@@ -385,7 +417,12 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        // The local business method takes an extra string in fourth position,
+                        // which is passed as empty here. The remote operation below has no such
+                        // parameter, so both paths run with the same effective input.
+                        result = new BLL.BLLLienFund(CurrentUserObj).getLienFundTransfer(lnEntireDate, ldStartDate, ldEndDate, "", OptionName, MissingPan, tnAcrosssegment);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getLienFundTr(lnEntireDate, ldStartDate, ldEndDate, OptionName, MissingPan, tnAcrosssegment);
@@ -411,7 +448,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.BLLPercOfExchTurn(CurrentUserObj).getPercOfExchTurn(ldStartDate, ldEndDate, OptionName);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getPercOfExchTurn(ldStartDate, ldEndDate, OptionName);
@@ -437,7 +476,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.BLLBulkDeal(CurrentUserObj).getExchangeOfDate(tdTransactiondate);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getExchangeOfDate(tdTransactiondate);
@@ -462,7 +503,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.BLLBulkDeal(CurrentUserObj).getBulkdealdetails(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getBulkdealdetails(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring);
@@ -490,7 +533,9 @@ namespace FenraTo.MISReportProxy {
                 // holds the cause.
                 string result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.BLLBulkDeal(CurrentUserObj).BulkExport(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring, ldTranDate);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.BulkExport(lcCashSettleFilter, lnBulkPerc, lcMainString, lcSubstring, ldTranDate);
@@ -517,7 +562,9 @@ namespace FenraTo.MISReportProxy {
                 // throws.
                 string result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.BLLBulkDeal(CurrentUserObj).CreateBulkZip(FilePath);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.CreateBulkZip(FilePath);
@@ -543,7 +590,9 @@ namespace FenraTo.MISReportProxy {
                 Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if (owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (owner.TwoTier) {
+                        result = new BLL.BLLOurGainCalc(CurrentUserObj).getOurGainCalc(ldStartDate, ldEndDate, lnReversal);
+                    }
                     else {
                         MISReportsServiceClient client = ServiceFactory.CreateMISReportsClient();
                         result = client.getOurGainCalc(ldStartDate, ldEndDate, lnReversal);

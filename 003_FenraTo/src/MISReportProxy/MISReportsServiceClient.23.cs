@@ -18,7 +18,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLThirdPartyChq(this.CurrentUserObj).getThirdPartychequedetails(ldStartDate, ldEndDate, lnReversal);
+                    }
                     else
                     {
                         // In three-tier mode a fresh client is made through ServiceFactory for
@@ -74,7 +76,12 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The direct business-layer call takes the file name by ref and two
+                        // further flags; the trailing false is passed only here and has no
+                        // counterpart on the remote call.
+                        mResult = new BLL.BLLDormantAcc(this.CurrentUserObj).getDormantaccountdetails(ldTranDate, tnTotaldays, tnIncludepreviousyear, OptionType, ref tcDormantAccfile, tldormant, false);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -114,7 +121,11 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The business-layer object is built per call with the current user, so
+                        // each request sees the user at the time the task runs.
+                        mResult = new BLL.BLLCliNonUsingSw(this.CurrentUserObj).getCriteriaDetails();
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -149,7 +160,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLCliNonUsingSw(this.CurrentUserObj).getClientLevelnonusage(lnEntireBranch, lcBranchFilter, lnEntireZone, lcZoneFilter, lnEntireRegion, lcRegionFilter);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -184,7 +197,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLPercOfBrInRs(this.CurrentUserObj).Clientpiecomparision(tdStartdate, tdEnddate, tnOnlypremium, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tdStartSettledate, tdEndSettledate, Option, tnTopclients, tcClientfile);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -217,7 +232,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLPercOfBrInRs(this.CurrentUserObj).getAllCriDetails();
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -250,7 +267,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLBookTypeTotTurn(this.CurrentUserObj).getProdForBookType();
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -283,7 +302,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLBookTypeTotTurn(this.CurrentUserObj).getExchForBooktype();
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -317,7 +338,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLBookTypeTotTurn(this.CurrentUserObj).getBooktypeTurn(tcExchBooktypeFilter, tnEntiredate, tdStartdate, tdEnddate, tnIgnorefirmnumber, tcFirmfilter, tnEntireproduct, tnProductcode, tnOptTurn, tcMainstring, tcSubstring);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -350,7 +373,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCWNonTradeDays(this.CurrentUserObj).getBranchCodeDetails();
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -384,7 +409,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCWNonTradeDays(this.CurrentUserObj).GetNonTradeDays(lnEntiredate, ldStartdate, ldEnddate, lnEntirebranch, lcBranchcode, ldTodaydate, tnAcrosssegment);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -418,7 +445,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientOpeningDate(this.CurrentUserObj).GetClientOpeningDate(ldStartDate, ldEndDate, lcStatus, false);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -452,7 +481,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCWNonTradeDays(this.CurrentUserObj).GetFranchiseeTurnover(lnEntiredate, ldStartdate, ldEnddate, lcExchangefilter, lnIncludePrevYear);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -485,7 +516,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientOpeningDate(this.CurrentUserObj).GetNavDetails(tdStartDate, tdEndDate, tnOnlyTdaybalance, OptionName);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -521,7 +554,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientOpeningDate(this.CurrentUserObj).InsertNavDetails(lstNav);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -555,7 +590,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBusinessIntel(this.CurrentUserObj).GetBusinessDetails(tdStartdate, tdEnddate, tnOrderamount);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -590,7 +627,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBusinessIntel(this.CurrentUserObj).GetPldgeUnPledgeDetails(tdTransdate, tdMarketdate, tdSpandate, tnfundsrequire, tnIncludemargin, tnClearbal, tnExcludeShort, tcTplus2Date, tnUptoLedBal, tnfutureflag, tdFuturedate, tcPledgeCode, tnIncludeCreditor, tnUptoScripVal, tnIncludeCashmargin, tnIncludeExpPayout, tcDPCode, tcDpID, OptionName, tcNonSebiMTF, tnPoaProcess, tdPoadate);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();
@@ -627,7 +666,9 @@ namespace FenraTo.MISReportProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBusinessIntel(this.CurrentUserObj).SaveData(tdTransdate, tdMarketdate, tdSpandate, tnfundsrequire, tnIncludemargin, tnClearbal, tnExcludeShort, tcTplus2Date, tnUptoLedBal, tnBrFund, tnStockValue, tnfutureflag, tdFuturedate, tcPledgeCode, tnIncludeCreditor, tnUptoScripVal, tnIncludeCashmargin, tnIncludeExpPayout, tcDPCode, tcDpID, OptionName, tcNonSebiMTF, tnPoaProcess, tdPoadate);
+                    }
                     else
                     {
                         MISReportsServiceClient tbase = ServiceFactory.CreateMISReportsClient();

@@ -37,7 +37,7 @@ namespace FenraTo.MISReportProxy {
                         mResult = MISReportsClient.getClientDetails(FromDate, ToDate, OptionName);
                     }
                     else
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllInspOfBooks(this.CurrentUserObj).getClientDetails(FromDate, ToDate, OptionName);
                 }
                 catch (Exception ex)
                 {
@@ -78,7 +78,7 @@ namespace FenraTo.MISReportProxy {
                         mResult = MISReportsClient.getAuditClBrok(param);
                     }
                     else
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllAuditClientBrokerage(this.CurrentUserObj).getAuditClBrok(param);
                 }
                 catch (Exception ex)
                 {
@@ -107,7 +107,7 @@ namespace FenraTo.MISReportProxy {
                         mResult = MISReportsClient.getusername();
                     }
                     else
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllAuditClientBrokerage(this.CurrentUserObj).getusername();
                 }
                 catch (Exception ex)
                 {
@@ -136,7 +136,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getTransBillDataCheckDetails(param);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllTransBillDataCheck(this.CurrentUserObj).getTransBillDataCheckDetails(param);
             }
             catch (Exception ex)
             {
@@ -165,7 +165,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getclientbrokslabdtl(mClientBrokerageParam);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.BLLClientBrokerageSlabDetail(this.CurrentUserObj).getclientbrokslabdtl(mClientBrokerageParam);
             }
             catch (Exception ex)
             {
@@ -194,7 +194,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditOffOrderEntry(tdAuditstartdate, tdAuditenddate, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditOffOrderDtls(tdAuditstartdate, tdAuditenddate, tcAccountcode, tnIgnoreacctopname);
             }
             catch (Exception ex)
             {
@@ -224,7 +224,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditClientMaster(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditClientMaster(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
             }
             catch (Exception ex)
             {
@@ -253,7 +253,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditClientDtls(tnAngleselection, tcFilter);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditClientList(tnAngleselection, tcFilter);
             }
             catch (Exception ex)
             {
@@ -282,7 +282,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditSegActiveDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditSegActiveMaster(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
             }
             catch (Exception ex)
             {
@@ -311,7 +311,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditPhyCertificate(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditPhyCertificate(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
             }
             catch (Exception ex)
             {
@@ -341,7 +341,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditFirmBehaviour(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountcode);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditFirmBehaviour(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountcode);
             }
             catch (Exception ex)
             {
@@ -370,7 +370,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditFrontEndLimit(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditFrontEndLimit(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
             }
             catch (Exception ex)
             {
@@ -401,7 +401,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditJournal(tdAuditstartdate, tdAuditenddate, tnOperator, tcOperatorCode, tnVoucher, tcVoucherFrom, tcVoucherTo, tnVoucherDate, tnSortingFilter, tcOperation);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditJournal(tdAuditstartdate, tdAuditenddate, tnOperator, tcOperatorCode, tnVoucher, tcVoucherFrom, tcVoucherTo, tnVoucherDate, tnSortingFilter, tcOperation);
             }
             catch (Exception ex)
             {
@@ -430,7 +430,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditClientDpAccounts(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditClientDpAccounts(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
             }
             catch (Exception ex)
             {
@@ -461,7 +461,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditCashBank(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountFilter, tnIgnoreacctopname, tnAcctorOperator, tnVoucher, tcVoucherFrom, tcVoucherTo, tcOperation);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditCashBank(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountFilter, tnIgnoreacctopname, tnAcctorOperator, tnVoucher, tcVoucherFrom, tcVoucherTo, tcOperation);
             }
             catch (Exception ex)
             {
@@ -490,7 +490,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAntiMoneyLaundering(tdTransactionDate);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAntiMoneyLaundering(this.CurrentUserObj).getAntiMoneyLaundering(tdTransactionDate);
             }
             catch (Exception ex)
             {
@@ -519,7 +519,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditUserModification(tdAuditstartdate, tdAuditenddate);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditUserModification(tdAuditstartdate, tdAuditenddate);
             }
             catch (Exception ex)
             {
@@ -549,7 +549,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditUserLogon(tdAuditstartdate, tdAuditenddate, tcOperator);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditUserLogon(tdAuditstartdate, tdAuditenddate, tcOperator);
             }
             catch (Exception ex)
             {
@@ -580,7 +580,7 @@ namespace FenraTo.MISReportProxy {
                     mResult = MISReportsClient.getAuditDemat(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountFilter, tnIgnoreacctopname, tnAcctorOperator, tcExchangefilter, tcBooktypefilter, tcSettlementfilter, tcOperation);
                 }
                 else
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditDemat(tdAuditstartdate, tdAuditenddate, tnOperator, tcAccountFilter, tnIgnoreacctopname, tnAcctorOperator, tcExchangefilter, tcBooktypefilter, tcSettlementfilter, tcOperation);
             }
             catch (Exception ex)
             {

@@ -56,7 +56,9 @@ namespace FenraTo.MISReportProxy {
                     // the call goes through a freshly created service client. Both branches must
                     // take the same arguments in the same order so the two modes give the same
                     // report.
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllActualProLoss(Client.CurrentUserObj).getInstitutionalMArketDiffr(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tnEntrireDate, tdStartdate, tdEnddate);
+                    }
                     else {
                         // A new service client is created for every Run and is not kept on the
                         // call, so concurrent calls never share a channel.
@@ -137,7 +139,9 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllActualProLoss(Client.CurrentUserObj).BusinessVolume(tcExchangeString, tcProductString, tnEntrireDate, tdStartdate, tdEnddate);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.BusinessVolume(tcExchangeString, tcProductString, tnEntrireDate, tdStartdate, tdEnddate);
@@ -219,7 +223,12 @@ namespace FenraTo.MISReportProxy {
                 // null if the call throws.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The in-process layer takes the output type by ref, as the last argument.
+                        // The remote service returns it through out, as the first argument. Keep
+                        // both argument orders as they are when editing either call.
+                        completion.mResult = new BLL.bllActualProLoss(Client.CurrentUserObj).DosBusinessVolume(tnEntireexchange, tnEntireProduct, tcProductCode, tcProdDesc, tcExchangecode, tnEntrireDate, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, ref completion.p_OutputType);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // An out argument is written by the callee. If the service call throws,
@@ -290,7 +299,9 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllAuditAcGeneralDtls(Client.CurrentUserObj).getAuditCollateralDetails(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, tnCollType);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getAuditCollateralDetails(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, tnCollType);
@@ -362,7 +373,11 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // Uses the branch master audit layer, not the account audit layer used by
+                        // the other audit calls in this file.
+                        completion.mResult = new BLL.bllAuditBranchMaster(Client.CurrentUserObj).getAuditTransactionChanges(vAuditStartDate, vAuditEndDate, vOperator, vAccountFilter, vIgnoreAcctOpnName, vAcctorOperator, vExchangeFilter, vBookTypeFilter, vSettlementFilter, vOperation);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getAuditTransactionChanges(vAuditStartDate, vAuditEndDate, vOperator, vAccountFilter, vIgnoreAcctOpnName, vAcctorOperator, vExchangeFilter, vBookTypeFilter, vSettlementFilter, vOperation);
@@ -424,7 +439,9 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllAuditAcGeneralDtls(Client.CurrentUserObj).getAuditFatcaDetails(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getAuditFatcaDetails(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
@@ -485,7 +502,9 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllAuditAcGeneralDtls(Client.CurrentUserObj).getAuditJobbingDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tcOptionType);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getAuditJobbingDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tcOptionType);
@@ -547,7 +566,9 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllAuditAcGeneralDtls(Client.CurrentUserObj).getAuditDeliveryDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tcOptionType);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getAuditDeliveryDtls(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tcOptionType);
@@ -632,7 +653,11 @@ namespace FenraTo.MISReportProxy {
                 // and so a failed call reports an empty name rather than null.
                 completion.tcXMLFileName = string.Empty;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The in-process layer returns the file name by ref, as the last argument.
+                        // The remote service returns it by out, as the first argument.
+                        completion.mResult = new BLL.bllGraphicalRepresentation(Client.CurrentUserObj).getFirmTurnplusbrok(tnAngleselection, tnEntireExchange, tcExchangeCode, tnEntireBookType, tcBookTypeCode, tnStartSettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tcFirmFilter, tnEntireproduct, tcProductfilter, tnTurnonStrike, tcOptionType, ref completion.tcXMLFileName);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getFirmTurnplusbrok(out completion.tcXMLFileName, tnAngleselection, tnEntireExchange, tcExchangeCode, tnEntireBookType, tcBookTypeCode, tnStartSettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tcFirmFilter, tnEntireproduct, tcProductfilter, tnTurnonStrike, tcOptionType);
@@ -690,7 +715,11 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The in-process method name begins with a lower-case "get", while the
+                        // service method begins with "Get". Each side is called by its own name.
+                        completion.mResult = new BLL.bllLDClassLibrary(Client.CurrentUserObj).getChartData(vFileName);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.GetChartData(vFileName);
@@ -742,7 +771,11 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // Branch operator profile requests are served in-process by the
+                        // pre-printed cheque setup layer.
+                        completion.mResult = new BLL.bllPrePrintedChqSetupWin(Client.CurrentUserObj).getBrOprProfileBasicDtls();
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getBrOprProfileBasicDtls();
@@ -796,7 +829,15 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The in-process layer fills the client's role button array by ref. The
+                        // next line copies it into the list that the completion reports.
+                        completion.mResult = new BLL.bllPrePrintedChqSetupWin(Client.CurrentUserObj).getBranchOptProfile(tcOperator, ref Client.RoleButtonArrey);
+                        // The list is built from the array after the call returns. If the array is
+                        // null, the List constructor throws ArgumentNullException. That exception
+                        // is caught below and reported like any other failure.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // On the remote path the service assigns the client's role button list
@@ -855,7 +896,11 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The parameter object is passed as it stands. Any change made to it
+                        // between the start of Run and this call is included.
+                        completion.mResult = new BLL.bllPrePrintedChqSetupWin(Client.CurrentUserObj).BranchOptProfileUpdate(vBranchOperatorProfileParam);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.BranchOptProfileUpdate(vBranchOperatorProfileParam);
@@ -912,7 +957,11 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // IT turnover and payment request calls are served in-process by the CTCL
+                        // terminal brokerage layer.
+                        completion.mResult = new BLL.BLLCTCLTerminalBrok(Client.CurrentUserObj).getITTurnoverReport(tdStartdate, tdEnddate, tcOptionType);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getITTurnoverReport(tdStartdate, tdEnddate, tcOptionType);
@@ -981,7 +1030,11 @@ namespace FenraTo.MISReportProxy {
                 // path has a defined value, and so a failed call reports an empty string.
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // The in-process layer takes the output type by ref, as the last argument.
+                        // The remote service takes it by out, as the first argument.
+                        completion.mResult = new BLL.BLLCTCLTerminalBrok(Client.CurrentUserObj).DosITTurnover(tdStartdate, tdEnddate, tnFileType, tnCopies, tcFilename, tcOptionType, tcReportOutput, ref completion.p_OutputType);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.DosITTurnover(out completion.p_OutputType, tdStartdate, tdEnddate, tnFileType, tnCopies, tcFilename, tcOptionType, tcReportOutput);
@@ -1040,7 +1093,9 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.BLLCTCLTerminalBrok(Client.CurrentUserObj).getChangePymtReqStatus(tdStartdate, tdEnddate);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getChangePymtReqStatus(tdStartdate, tdEnddate);
@@ -1100,7 +1155,11 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // Both paths take the error text by ref, so any text set before Run
+                        // reaches the callee as input.
+                        completion.mResult = new BLL.BLLCTCLTerminalBrok(Client.CurrentUserObj).SaveChangePymtReqStatus(p_Str, ref p_Error);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.SaveChangePymtReqStatus(p_Str, ref p_Error);
@@ -1155,7 +1214,11 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        // Client risk requests are served in-process by the client risk template
+                        // layer.
+                        completion.mResult = new BLL.bllClientRiskTemplate(Client.CurrentUserObj).getClientriskData(RecAddClient, tnIgnoreswprovider);
+                    }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         completion.mResult = serviceClient.getClientriskData(RecAddClient, tnIgnoreswprovider);

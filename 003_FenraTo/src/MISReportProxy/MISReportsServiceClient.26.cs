@@ -29,7 +29,9 @@ namespace FenraTo.MISReportProxy {
                 // a raw thread would end the process, so errors are handed to the completion event
                 // instead.
                 try {
-			  if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+			  if (this.TwoTier) {
+                mResult = new BLL.bllClientRiskTemplate(this.CurrentUserObj).GetFilterData(tnignoreswprov);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.GetFilterData(tnignoreswprov);
@@ -66,7 +68,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-			  if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+			  if (this.TwoTier) {
+                mResult = new BLL.bllClientOpeningDate(this.CurrentUserObj).GetProbablespanDetails(tdStartdate, tdEndDate);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.GetProbablespanDetails(tdStartdate, tdEndDate);
@@ -100,7 +104,12 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile tcOutputfile = null;
                 
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        // The local business layer fills the second file through a ref parameter.
+                        // The service proxy below returns it through an out parameter placed
+                        // first.
+                        mResult = new BLL.BLLDuplicateEntryReports(this.CurrentUserObj).getAFLFileExport(tdTransactionDate, tdFinancialDate, tcSegmenttype, tcFileName, ref tcOutputfile);
+                    }
                     else {
                         MISReportsService client = ServiceFactory.CreateMISReportsClient();
                         // In the generated proxy the out parameter comes before the inputs, so the
@@ -136,7 +145,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-			  if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+			  if (this.TwoTier) {
+                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditMFNotional(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditMFNotional(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
@@ -162,7 +173,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-			  if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+			  if (this.TwoTier) {
+                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditTerminalBrok(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditTerminalBrok(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode);
@@ -192,7 +205,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditStateDtls(tdAuditstartdate, tdAuditenddate, tcAccountcode);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditStateDetails(tdAuditstartdate, tdAuditenddate, tcAccountcode);
@@ -218,7 +233,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditBenMaster(tdAuditstartdate, tdAuditenddate, tcAccountcode);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditBenMaster(tdAuditstartdate, tdAuditenddate, tcAccountcode);
@@ -244,7 +261,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditLockTable(tdAuditstartdate, tdAuditenddate, tcAccountcode);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditLockTable(tdAuditstartdate, tdAuditenddate, tcAccountcode);
@@ -270,7 +289,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditOpeningBal(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditOpeningBal(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
@@ -296,7 +317,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditHavala(tdAuditstartdate, tdAuditenddate, tcAccountcode);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditHavala(tdAuditstartdate, tdAuditenddate, tcAccountcode);
@@ -322,7 +345,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditBillSum(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditBillSum(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname);
@@ -348,7 +373,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getAuditNoDelivery(tdAuditstartdate, tdAuditenddate, tcAccountcode);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getAuditNoDelivery(tdAuditstartdate, tdAuditenddate, tcAccountcode);
@@ -377,7 +404,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllAuditAcGeneralDtls(this.CurrentUserObj).getHrtBlockAudit(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, OptionType);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getHrtBlockAudit(tdAuditstartdate, tdAuditenddate, tnAcctorOperator, tcAccountcode, tnIgnoreacctopname, OptionType);
@@ -403,7 +432,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllEmailLogReg(this.CurrentUserObj).getEmailregister(vmodSMSDetailReportparam);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getEmailregister(vmodSMSDetailReportparam);
@@ -432,7 +463,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).InsertEmailLog(filePath, fileName);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.InsertEmailLog(filePath, fileName);
@@ -464,7 +497,9 @@ namespace FenraTo.MISReportProxy {
                 string p_opType = string.Empty;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllEmailLogReg(this.CurrentUserObj).dosEmailLogReg(vmodSMSDetailReportparam, ref p_opType);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 // As with the other proxy calls, the out value is the first argument.
@@ -497,7 +532,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllBusinessIntel(this.CurrentUserObj).getPledgeCode();
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getPledgeCode();
@@ -525,7 +562,11 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile tcOutputfile = null ;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                // As in getAFLFileExportAsync, the local call uses ref and the proxy call uses a
+                // leading out.
+                mResult = new BLL.BLLDuplicateEntryReports(this.CurrentUserObj).getomnyfileexp(tdTransactionDate, tdFinancialDate, tcSegmenttype, tcFileName, ref tcOutputfile);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getomnyfileexp(out tcOutputfile, tdTransactionDate, tdFinancialDate, tcSegmenttype, tcFileName);
@@ -557,7 +598,9 @@ namespace FenraTo.MISReportProxy {
                 System.Exception _Exception = null;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllStockLimit(this.CurrentUserObj).getInspBookofAccounts(tdStartDate, tdEndDate,PreFinancialYear);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 mResult = client.getInspBookofAccounts(tdStartDate, tdEndDate,PreFinancialYear);
@@ -591,7 +634,9 @@ namespace FenraTo.MISReportProxy {
                 Model.clsZipFile vFileDetail= null;
                 
                 try {
-				if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if (this.TwoTier) {
+                mResult = new BLL.bllStockLimit(this.CurrentUserObj).ExportInspBookofAccounts(_listBookAc, ref tcBookAcfile, ref vFileDetail);
+            }
             else {
                 MISReportsService client = ServiceFactory.CreateMISReportsClient();
                 // Two out values come first in the proxy call, in the same order as the two ref

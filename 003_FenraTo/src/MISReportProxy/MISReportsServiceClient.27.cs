@@ -29,7 +29,9 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if ((this.atjs.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.atjs.TwoTier == true)) {
+                        completion.mResult = new BLL.bllClientOpeningDate(this.atjs.CurrentUserObj).GetRMClientDetails(this.tcStatus, this.fileName);
+                    }
                     else {
                         MISReportsServiceClient client;
                         client = ServiceFactory.CreateMISReportsClient();
@@ -71,7 +73,9 @@ namespace FenraTo.MISReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if ((this.atjw.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.atjw.TwoTier == true)) {
+                        completion.mResult = new BLL.bllClientOpeningDate(this.atjw.CurrentUserObj).getDormantSuspensionDetail(this.DormantSuspansionParam);
+                    }
                     else {
                         MISReportsServiceClient client;
                         client = ServiceFactory.CreateMISReportsClient();

@@ -54,7 +54,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCashBankLOGreg(this.CurrentUserObj).UpdateProcessCashbankLog(selectItem, BancrecoYN, nchkEntNarr, loNarration1, loNarration2, loNarration3, loNarration4, NPRODUCTCODE, PickupSearies, ref LcFileNamePath);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -87,7 +89,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCashBankLOGreg(this.CurrentUserObj).getCashBankLOGReport(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref p_OutputType);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -119,7 +123,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getJournalRegister(tcOptionType, ref this.RoleButtonArrey);
+                        this.RoleButton = new System.Collections.Generic.List<string>();
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -151,7 +158,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getJVSeries(tcMainstring);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -182,7 +191,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getJournalvoucherRefresh(tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, PreFinancialYear);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -214,7 +225,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getDosReportJournalvoucher(tcSubstring, tnIgnorestartdate, tnIgnorefirmnumber, tdStartdate, tdEnddate, tnParticularexchange, tcExchangefilter, tnParticularbranch, tcBranchfilter, tnSpecialjv, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcFirmfilter, tncopgReportoutput, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref p_OutputType);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -246,7 +259,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCashBankChkrMaker(this.CurrentUserObj).getCashBankChkrMakerDeatils();
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -277,7 +292,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCashBankChkrMaker(this.CurrentUserObj).getCashbankcheckermakerRefresh(tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, PreFinancialYear);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -309,7 +326,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCashBankChkrMaker(this.CurrentUserObj).getDosCashbankcheckermaker(tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnFileType, tncopies, tcfilename, tcVouchertyp, PreFinancialYear, ref p_OutputType);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -342,7 +361,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllImportDPCDetails(this.CurrentUserObj).GetImportDPCDetails(tcFilename, tcOptionName, tcExch, tdDateTime, ref BadFile, tcMainFileName);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -376,7 +397,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientWiseDPCSummary(this.CurrentUserObj).ClientDPCSummary(tdStartdate, tdEnddate, tnDatasessionid, tnCreditInterest, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tnChargeabove, ref cFileName, ref CsvFileName);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -409,7 +432,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientWiseDPCSummary(this.CurrentUserObj).getClientList();
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -441,7 +466,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientWiseDPCSummary(this.CurrentUserObj).ImportJvProcess(vJvImportparam, ref SaveFile);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -473,7 +500,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLNCDClientBen(this.CurrentUserObj).getNCDClientBen();
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -504,7 +533,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).GetImportMarginStatement(tcFilename, tcOptionName, tdTransactionDate, lstMarginOption, tdBenDPID, strSegment, strExchange, iIsMutual, lcmainfilename);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -535,7 +566,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllNotionalProfitLossSummary(this.CurrentUserObj).getNotionalProfitLossSummary(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();

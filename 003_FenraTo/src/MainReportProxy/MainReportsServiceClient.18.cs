@@ -36,7 +36,10 @@ namespace FenraTo.MainReportProxy
                     // Both branches take the same arguments in the same order, so any signature
                     // change must be made on both sides.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllIntersettlementOrder myobj = new BLL.bllIntersettlementOrder(CurrentUserObj);
+                        mResult = myobj.getInterSettleDelivery(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange);
+                    }
                     else
                     {
                         // A new client comes from ServiceFactory on every call. The remote call is
@@ -82,7 +85,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllPostingHoldstockholiday myobj = new BLL.bllPostingHoldstockholiday(CurrentUserObj);
+                        mResult = myobj.SaveAutoholdtransfer(tcXmlFilename, tdTransactiondate, tbtransferholdtoBen, tdExecutiondate);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -118,7 +124,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllIntersettlementOrder myobj = new BLL.bllIntersettlementOrder(CurrentUserObj);
+                        mResult = myobj.Intersettlementinstruction(tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdExecutiondate, tcDematLesssettlementfilter, tnCdslGrossPayin, tnNsdlGrosspayin, tnBenTransfer, tnPoaTransfer);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -152,7 +161,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllFoTradeconfirmation myobj = new BLL.bllFoTradeconfirmation(CurrentUserObj);
+                        mResult = myobj.FoTradeconfirmation(tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcTradefile, tcBooktype, tcExchangeOperation);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -185,7 +197,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLScriptmasterMiscellaneous myobj = new BLL.BLLScriptmasterMiscellaneous(CurrentUserObj);
+                        mResult = myobj.ImportInactScrip(tcFilename, tcExch);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -219,7 +234,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTurnoverBudget myobj = new BLL.bllTurnoverBudget(CurrentUserObj);
+                        mResult = myobj.getBudgetDetails(Param);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -253,7 +271,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTurnoverBudget myobj = new BLL.bllTurnoverBudget(CurrentUserObj);
+                        mResult = myobj.SaveBudget(tcFilename, inapplybudget, icstartmonth);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -287,7 +308,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLBreakupAutoDemat myobj = new BLL.BLLBreakupAutoDemat(CurrentUserObj);
+                        mResult = myobj.SaveAutointersettleinst(_Param);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -320,7 +344,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllMutualFund myobj = new BLL.bllMutualFund(CurrentUserObj);
+                        mResult = myobj.getMutFundNotRegister();
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -354,7 +381,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLScripMaster myobj = new BLL.BLLScripMaster(CurrentUserObj);
+                        mResult = myobj.ImportPTSTInfo(tcFilename, tdTransactionDate, lstMarginOption);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -388,7 +418,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllPostingAutoSubscriptionCharges myobj = new BLL.bllPostingAutoSubscriptionCharges(CurrentUserObj);
+                        mResult = myobj.Subscriptionchargesstatus(tdTransactiondate, tdStartdate, tdEnddate, tdMarketdate, tcOptiontyp, tnOnlyError, tnAddmethod, tcSelection);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -422,7 +455,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLBreakupSEBIExep myobj = new BLL.BLLBreakupSEBIExep(CurrentUserObj);
+                        mResult = myobj.SaveSebiExcep(_Param);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -456,7 +492,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllContractControl myobj = new BLL.bllContractControl(CurrentUserObj);
+                        mResult = myobj.Sebimtfctrl(_Param);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -489,7 +528,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllContractControl myobj = new BLL.bllContractControl(CurrentUserObj);
+                        mResult = myobj.SEBIMTF_Malphodo(_Param);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -522,7 +564,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllContractControl myobj = new BLL.bllContractControl(CurrentUserObj);
+                        mResult = myobj.SEBIMTF_MalphodoExport(_Param);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -559,7 +604,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllContractControl myobj = new BLL.bllContractControl(CurrentUserObj);
+                        mResult = myobj.Sebimtfctrlbreakup(_Param);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -594,7 +642,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
+                        mResult = myobj.getprintingchrgdet(tdStartdate, tdEnddate, tcCgstchargecode, tcSgstchargecode, tcIgstchargecode, tcUgstchargecode, tcExchangecode, tcBooktypecode);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -628,7 +679,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
+                        mResult = myobj.updateprintingchqdet(tcxmlfilename, tcJvseriescode, tcDebitac, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tdJvdate, tcExchcode, tcBooktype, tcCgstchargecode, tcSgstchargecode, tcIgstchargecode, tcUgstchargecode);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -660,7 +714,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
+                        mResult = myobj.getPrintingChargesMaster();
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -693,7 +750,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
+                        mResult = myobj.InsertPrintingCharges(tcClientCode, tcReportCode, tdDateofPrint, tnNoofCopies);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -726,7 +786,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLcreatejvformat myobj = new BLL.BLLcreatejvformat(CurrentUserObj);
+                        mResult = myobj.createjvformat(mList2, tcxmlfilename, tcFilepath, tcJvseriescode, tcDebitac, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tdJvdate, tnAmmount);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -760,7 +823,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLSebiMTFshortfall myobj = new BLL.BLLSebiMTFshortfall(CurrentUserObj);
+                        mResult = myobj.SaveSebiMTFshortfall(tcXmlfile, dtTrandate);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -797,7 +863,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllPositionSquareOff myobj = new BLL.bllPositionSquareOff(CurrentUserObj);
+                        mResult = myobj.getproduct();
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -832,7 +901,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllElearning myobj = new BLL.bllElearning(CurrentUserObj);
+                        mResult = myobj.jvforReversalfin(tcXmlfile, tdTransactiondate, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcDebitac, tnSebimtfproduct);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -866,7 +938,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLPOAInstructionInMatur myobj = new BLL.BLLPOAInstructionInMatur(CurrentUserObj);
+                        mResult = myobj.getPoaInstructions(tcXmlfile, tcFilepath, tdTransactiondate, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcDebitac);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -898,7 +973,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
+                        mResult = myobj.GetExchangeDetails();
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -931,7 +1009,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllexbill myobj = new BLL.bllexbill(CurrentUserObj);
+                        mResult = myobj.Bloombergcode();
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -964,7 +1045,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllPositionNetOffsetSplit myobj = new BLL.bllPositionNetOffsetSplit(CurrentUserObj);
+                        mResult = myobj.cashplusfonetoutstandingposition(_param);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -998,7 +1082,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
+                        mResult = myobj.getSubFinClientlisttable(tdStartDate, tdEndDate, tcClientCode, tcClientcodefilter, lstCliImp, PreFinancialYear, tcProductfilter, tnVirtualLedger, tnPrintonlybounced, tnPrintonlyFailures, tdTransactiondate, tnIgnoreeconfirm, lcDownloadDir);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1031,7 +1118,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllStateSuperSaver myobj = new BLL.bllStateSuperSaver(CurrentUserObj);
+                        mResult = myobj.getSYDALIASuperSaver(tnSelection, tdStartdt, tdEnddt);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1064,7 +1154,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
+                        mResult = myobj.GetVoucherSignature(vVoucherNO);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1097,7 +1190,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLExportImportExcel myobj = new BLL.BLLExportImportExcel(CurrentUserObj);
+                        mResult = myobj.ExportBankAccBal(tdTransactiondate, tcXmlFile, tccircularid, tcDocpath, tcoptiontype, cscripcode);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1130,7 +1226,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllOnlineReports myobj = new BLL.bllOnlineReports(CurrentUserObj);
+                        mResult = myobj.getPreFinancialYear(tcOption);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1163,7 +1262,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllCreateSignature myobj = new BLL.bllCreateSignature(CurrentUserObj);
+                        mResult = myobj.SaveActiveflag(lcFileName);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
@@ -1196,7 +1298,10 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllLDClassLibrary myobj = new BLL.bllLDClassLibrary(CurrentUserObj);
+                        mResult = myobj.GetRolesDetails(AddRole, EditRole, DeleteRole);
+                    }
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();

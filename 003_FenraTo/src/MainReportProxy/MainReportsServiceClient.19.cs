@@ -17,7 +17,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        result = new BLL.bllContracts(CurrentUserObj).Contdigitalclifilter(tdTransactiondate, tnAngleselection, tnDatasessionid, tcClientfilter, tcClientnamefilter, tcDigitalprovider, tnPrintonlybounced, tnPrintonlyFailures, tcCashsettlementfilter, tcFosettlementfilter, tnIgnoreeconfirm, tnIgnoreFamily, tnMergecontract, tnEntirecontract, tnStartcontractno, tnEndcontractno, tcContractselfilter, tnIgnoresubbroker, tcFileLocation, tnIgnoreinstitution, tnSegment);
+                    } else {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                         result = client.Contdigitalclifilter(tdTransactiondate, tnAngleselection, tnDatasessionid, tcClientfilter, tcClientnamefilter, tcDigitalprovider, tnPrintonlybounced, tnPrintonlyFailures, tcCashsettlementfilter, tcFosettlementfilter, tnIgnoreeconfirm, tnIgnoreFamily, tnMergecontract, tnEntirecontract, tnStartcontractno, tnEndcontractno, tcContractselfilter, tnIgnoresubbroker, tcFileLocation, tnIgnoreinstitution, tnSegment);
                     }
@@ -42,7 +44,10 @@ namespace FenraTo.MainReportProxy {
                 Model.clsZipFile result = null;
                 string lcXmlFileName = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        var ds = new DataSet();
+                        result = new BLL.bllContracts(CurrentUserObj).derivativescontract(tcExchangecode, tcBooktypecode, tcGroupName, tnSettlement, tcClientfilter, tdTransactiondate, tnPrintbouncedcontract, tnOnlyfailures, tnAnglselection, tlContbillcombine, tcExchangeOperation, tcScripfilter, tnSortorder, tnEntirecontract, tnStartcontractno, tnEndcontractno, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, tcCliinstfilter, tcStartClientCode, tcEndClientCode, ReportType, _SelectedSettle, tnIgnoreinstitution, out ds, out lcXmlFileName);
+                    } else {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                         result = client.derivativescontract(out lcXmlFileName, tcExchangecode, tcBooktypecode, tcGroupName, tnSettlement, tcClientfilter, tdTransactiondate, tnPrintbouncedcontract, tnOnlyfailures, tnAnglselection, tlContbillcombine, tcExchangeOperation, tcScripfilter, tnSortorder, tnEntirecontract, tnStartcontractno, tnEndcontractno, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, tcCliinstfilter, tcStartClientCode, tcEndClientCode, ReportType, _SelectedSettle, cLdParam1, cLdParam2, DataString, FinancialYear, FirmNumber, tnIgnoreinstitution);
                     }
@@ -67,7 +72,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        result = new BLL.BLLTrialBalance(CurrentUserObj).getTrialBalanceDetails(OptionType);
+                    } else {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                         result = client.getTrialBalanceDetails(OptionType);
                     }
@@ -92,7 +99,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        result = new BLL.BLLTrialBalance(CurrentUserObj).getFinancialsummary(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorestartdate, tnIgnoreExchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, "", lcReportSelect, lcBalCheck, OptType, tnClubotheraccounts, tnClubmarginaccounts, PreFinancialYear, tnIgnoreSubBroker, 1);
+                    } else {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                         result = client.getFinancialsummary(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorestartdate, tnIgnoreExchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, gcTelnoFen, lcReportSelect, lcBalCheck, OptType, tnClubotheraccounts, tnClubmarginaccounts, PreFinancialYear, tnIgnoreSubBroker);
                     }
@@ -117,7 +126,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        result = new BLL.BLLTrialBalance(CurrentUserObj).getFinforsummary(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tdCashBillDate, tdFoBillDate, "", lcReportSelect, lcBalCheck, OptType);
+                    } else {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                         result = client.getFinforSummary(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tdCashBillDate, tdFoBillDate, gcTelnoFen, lcReportSelect, lcBalCheck, OptType);
                     }
@@ -142,7 +153,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        result = new BLL.BLLTrialBalance(CurrentUserObj).getcurrentandfuturedrcr(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tdLastdate, tnIgnoreExchange, tcSegmentselection, tcFirmFilter, tcProductfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchfilter, tnEntireexchange, tcExchangecode, lcReportSelect, lcBalCheck, tnIncludeholidays, PreFinancialYear);
+                    } else {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                         result = client.getcurrentandfuturedrcr(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tdLastdate, tnIgnoreExchange, tcSegmentselection, tcFirmFilter, tcProductfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchfilter, tnEntireexchange, tcExchangecode, lcReportSelect, lcBalCheck, tnIncludeholidays, PreFinancialYear);
                     }
@@ -167,7 +180,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        result = new BLL.BLLTrialBalance(CurrentUserObj).getExchangewisedrcr(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcClientfilter, tcFirmFilter, tcProductfilter, tcFirstexchange, tcSecondexchange, tcThirdexchange, tcFourthexchange, tcFifthexchange, tcSixthexchange, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchFilter, tnIgnoreSubBrok, tnReportOutput, PreFinancialYear, false);
+                    } else {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                         result = client.getExchangewisedrcr(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcClientfilter, tcFirmFilter, tcProductfilter, tcFirstexchange, tcSecondexchange, tcThirdexchange, tcFourthexchange, tcFifthexchange, tcSixthexchange, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchFilter, tnIgnoreSubBrok, tnReportOutput, PreFinancialYear);
                     }
@@ -192,7 +207,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        result = new BLL.BLLTrialBalance(CurrentUserObj).getExchangewisedrcrDosFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcClientfilter, tcFirmFilter, tcProductfilter, tcFirstexchange, tcSecondexchange, tcThirdexchange, tcFourthexchange, tcFifthexchange, tcSixthexchange, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchFilter, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, BalanceCheck, gcSetupDate, gcSetupTime, lcReportNo, _ChkBreakup, lcReportType, tnIgnoreSubBrok, PreFinancialYear);
+                    } else {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                         result = client.getExchangewisedrcrDosFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcClientfilter, tcFirmFilter, tcProductfilter, tcFirstexchange, tcSecondexchange, tcThirdexchange, tcFourthexchange, tcFifthexchange, tcSixthexchange, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchFilter, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, BalanceCheck, gcSetupDate, gcSetupTime, lcReportNo, _ChkBreakup, lcReportType, tnIgnoreSubBrok, PreFinancialYear);
                     }
@@ -217,7 +234,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        result = new BLL.BLLTrialBalance(CurrentUserObj).getMultiFirmTrial(tnDatasessionid, tdStartdate, tdEnddate, tnAngleselection, tcDbfalias, tcBackend, tcHavingfilter, tnGreaterthanzero, tcMainstring, tcSubstring, tcProductfilter, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchFilter, tnReportOutput, lcBalCheck, PreFinancialYear);
+                    } else {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                         result = client.getMultiFirmTrial(tnDatasessionid, tdStartdate, tdEnddate, tnAngleselection, tcDbfalias, tcBackend, tcHavingfilter, tnGreaterthanzero, tcMainstring, tcSubstring, tcProductfilter, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchFilter, tnReportOutput, lcBalCheck, PreFinancialYear);
                     }
@@ -242,7 +261,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if ((this.TwoTier == true)) {
+                        result = new BLL.BLLTrialBalance(CurrentUserObj).getDosFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, "Oracle", tcDbfalias, tcMainstring, tcSubstring, tnIgnorestartdate, tnIgnoreExchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tcProductcode, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, BalanceCheck, gcSetupDate, gcSetupTime, lcReportNo, ChkBreakup, lcReportType, PreFinancialYear);
+                    } else {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                         result = client.getDosFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorestartdate, tnIgnoreExchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tcProductcode, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, BalanceCheck, gcSetupDate, gcSetupTime, lcReportNo, ChkBreakup, lcReportType, PreFinancialYear);
                     }

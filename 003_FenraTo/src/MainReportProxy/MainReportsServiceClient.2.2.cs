@@ -22,7 +22,33 @@ namespace FenraTo.MainReportProxy
         public void getSelectionDetailsAsync(object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    // Both indicators start as empty strings, so the handler always receives two
+                    // strings. If the call fails, they stay empty and Error is set.
+                    string lcDrColorIndicator = string.Empty;
+                    string lcCrColorIndicator = string.Empty;
+                    try
+                    {
+                        // Locally the indicators come back through ref. The remote proxy below
+                        // returns them through out. The array handed to the event puts debit
+                        // before credit in both branches.
+                        mResult = new bllFinanceScreen(CurrentUserObj).getSelectionDetails(ref lcDrColorIndicator, ref lcCrColorIndicator);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getSelectionDetailsCompleted != null))
+                            this.getSelectionDetailsCompleted(this, new getSelectionDetailsCompletedEventArgs(new object[] { mResult, lcDrColorIndicator, lcCrColorIndicator }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
 
             else
             {
@@ -64,7 +90,26 @@ namespace FenraTo.MainReportProxy
         public void getSelctDetailsAsync(string OptName, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getSelctDetails(OptName);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getSelctDetailsCompleted != null))
+                            this.getSelctDetailsCompleted(this, new getSelctDetailsCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
 
             else
             {
@@ -98,7 +143,26 @@ namespace FenraTo.MainReportProxy
         public void getSelectionDetailsForPrintAsync(object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getSelectionDetailsForPrint();
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getSelectionDetailsForPrintCompleted != null))
+                            this.getSelectionDetailsForPrintCompleted(this, new getSelectionDetailsForPrintCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
 
             else
             {
@@ -136,7 +200,28 @@ namespace FenraTo.MainReportProxy
         public void getAccountsAsync(object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getAccounts();
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getAccountsCompleted != null))
+                            this.getAccountsCompleted(this, new getAccountsCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+
+
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -176,7 +261,26 @@ namespace FenraTo.MainReportProxy
         public void getAccountsAccCriteriaAsync(string strQuery, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getAccountsAccCriteria(strQuery);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getAccountsAccCriteriaCompleted != null))
+                            this.getAccountsAccCriteriaCompleted(this, new getAccountsAccCriteriaCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -213,7 +317,29 @@ namespace FenraTo.MainReportProxy
         public void getFinanceGridAsync(FinanceFilterCriteria objFinanceFilterCriteria, FinancialGridFilter objFinancialGridFilter, bool IsLedgerTableUsed, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        // In the local branch the filter objects go to the getFinancialstatement
+                        // overload that takes them directly. The remote branch calls
+                        // getFinanceGrid with the same three arguments.
+                        mResult = new bllFinanceScreen(CurrentUserObj).getFinancialstatement(objFinanceFilterCriteria, objFinancialGridFilter,IsLedgerTableUsed);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getFinanceGridCompleted != null))
+                            this.getFinanceGridCompleted(this, new getFinanceGridCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -252,7 +378,28 @@ namespace FenraTo.MainReportProxy
             int tnParticularexchange, string tcExchangecode, int tnParticularbranch, string tcBranchcode, string tcFirmFilter, int tnEconfirmFlag, int tnPrintacctwithouttran, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getFinancialstatement(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection,
+                                  tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorestartdate, tnIgnoreExchange,
+                                  tnParticularexchange, tcExchangecode, tnParticularbranch, tcBranchcode, tcFirmFilter, tnEconfirmFlag, tnPrintacctwithouttran);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getFinancialStatementGridCompleted != null))
+                            this.getFinancialStatementGridCompleted(this, new getFinancialStatementGridCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -292,7 +439,26 @@ namespace FenraTo.MainReportProxy
                     int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string tcBackend, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getClientSubInfo(tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcBackend);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getClientSubInfoCompleted != null))
+                            this.getClientSubInfoCompleted(this, new getClientSubInfoCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -330,7 +496,26 @@ namespace FenraTo.MainReportProxy
         public void getFirmNumbersAccCodeAsync(string ClientCode, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getFirmNumbers(ClientCode);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getFirmNumbersAccCodeCompleted != null))
+                            this.getFirmNumbersAccCodeCompleted(this, new getFirmNumbersAccCodeCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -366,7 +551,26 @@ namespace FenraTo.MainReportProxy
         public void getFinalSumAccCriteriaAsync(string strQuery, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getFinalSumAccCriteria(strQuery);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getFinalSumAccCriteriaCompleted != null))
+                            this.getFinalSumAccCriteriaCompleted(this, new getFinalSumAccCriteriaCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -399,7 +603,26 @@ namespace FenraTo.MainReportProxy
         public void getFirmWithoutCurrentAsync(object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getFirmWithoutCurrent();
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getFirmWithoutCurrentCompleted != null))
+                            this.getFirmWithoutCurrentCompleted(this, new getFirmWithoutCurrentCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -438,7 +661,26 @@ namespace FenraTo.MainReportProxy
         public void getClientlisttableAsync(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, OrderCriteria, tcMainstring, tcSubstring, tcBackend);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getClientlisttableCompleted != null))
+                            this.getClientlisttableCompleted(this, new getClientlisttableCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -476,7 +718,26 @@ namespace FenraTo.MainReportProxy
         public void getClientListDOSAsync(int tnAngleselection, string tcMainstring, FileDetailsFinStatement objFileDetailsFinStatement, FinancialGridFilter objFinancialGridFilter, FinanceFilterCriteria objFinanceFilterCriteria, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getClientListDOS(tnAngleselection, tcMainstring, objFileDetailsFinStatement, objFinancialGridFilter, objFinanceFilterCriteria);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getClientListDOSCompleted != null))
+                            this.getClientListDOSCompleted(this, new getClientListDOSCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -509,7 +770,28 @@ namespace FenraTo.MainReportProxy
         public void getDOSFinConfirmAsync(string tcMainstring, FileDetailsFinStatement objFileDetailsFinStatement, FinancialGridFilter objFinancialGridFilter, FinanceFilterCriteria objFinanceFilterCriteria, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        // Locally this uses the four-argument getClientListDOS overload, which
+                        // takes no angle selection. Remotely it calls getDOSFinConfirm.
+                        mResult = new bllFinanceScreen(CurrentUserObj).getClientListDOS(tcMainstring, objFileDetailsFinStatement, objFinancialGridFilter, objFinanceFilterCriteria);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getDOSFinConfirmCompleted != null))
+                            this.getDOSFinConfirmCompleted(this, new getDOSFinConfirmCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -547,7 +829,31 @@ namespace FenraTo.MainReportProxy
                             FinanceFilterCriteria objFinanceFilterCriteria, string _ClientCode, List<AllCompanies> listFirmsWithoutCurrent, DateTime _StartDate, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllFinanceScreen(CurrentUserObj).getOpeningBalance(
+                          tnAngleselection,
+                          objFinanceFilterCriteria,
+                          _ClientCode, listFirmsWithoutCurrent,
+                          _StartDate
+                            );
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.getOpeningBalanceCompleted != null))
+                            this.getOpeningBalanceCompleted(this, new getOpeningBalanceCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>

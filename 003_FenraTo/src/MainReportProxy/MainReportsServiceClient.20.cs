@@ -16,7 +16,9 @@ namespace FenraTo.MainReportProxy {
                 // subscriber then sees it as the Error of the completion event instead of it being
                 // lost on the worker thread.
                 try {
-                    if (anup.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (anup.TwoTier) {
+                        completion.mResult = new BLL.BLLTrialBalance(anup.CurrentUserObj).getMultiFirmDosFile(tnDatasessionid, tdStartdate, tdEnddate, tnAngleselection, tcDbfalias, tcBackend, tcHavingfilter, tnGreaterthanzero, tcMainstring, tcSubstring, tcProductfilter, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchFilter, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, BalanceCheck, gcSetupDate, gcSetupTime, lcReportNo, _ChkBreakup, lcReportType, PreFinancialYear);
+                    } else {
                         // A new service client is created for every job, so concurrent jobs never
                         // share one channel.
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -105,7 +107,11 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The in-process path passes the literal "Oracle" in the backend position.
+                        // tcBackend is read only on the remote path below.
+                        completion.mResult = new BLL.BLLTrialBalance(client.CurrentUserObj).getCurForthDosFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, "Oracle", tcDbfalias, tcMainstring, tcSubstring, tdLastdate, tnIgnoreExchange, tcSegmentselection, tcFirmFilter, tcProductfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntirebranch, tcBranchfilter, tnEntireexchange, tcExchangecode, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, BalanceCheck, gcSetupDate, gcSetupTime, lcReportNo, lcReportType, StatusOrder, tnIncludeholidays, PreFinancialYear);
+                    } else {
                         MainReportsServiceClient serviceClient = ServiceFactory.CreateMainReportsClient();
                         // The service proxy takes tcBackend at the same position where the
                         // business-layer call above takes the literal.
@@ -152,7 +158,11 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // In-process, the business object is built from client.CurrentUserObj, so
+                        // it acts for whichever user is current when the worker runs.
+                        completion.mResult = new BLL.bllClientBill(client.CurrentUserObj).getClientList(_Angleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tlPrintatho);
+                    } else {
                         MainReportsServiceClient serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.getClientBillList(_Angleselection, _Ordercriteria, tcBillFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tlPrintatho);
                     }
@@ -216,7 +226,13 @@ namespace FenraTo.MainReportProxy {
                 completion.listSebiRegno = null;
                 completion.XmlFilename = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The business layer takes the two extra results as ref arguments in the
+                        // middle of its parameter list. The proxy below takes them as out
+                        // arguments at the front. Keep each list in its own order when adding
+                        // parameters.
+                        completion.mResult = new BLL.bllClientBill(client.CurrentUserObj).getClientBill(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, tnEntireDates, tdStartDate, tdEndDate, ref completion.listSebiRegno, tnIgnoreConfirm, ref completion.XmlFilename, tnProductcode, CclpostingCheck);
+                    } else {
                         MainReportsServiceClient serviceClient = ServiceFactory.CreateMainReportsClient();
                         // The out parameters come first here, followed by the inputs in the same
                         // order as the in-process call.
@@ -298,7 +314,12 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The in-process call has one more argument than the service call: a
+                        // literal 0 placed between OptionType and tnProductcode. When adding
+                        // parameters, keep that position in step.
+                        completion.mResult = new BLL.bllClientBill(client.CurrentUserObj).getClientBillDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcBillFilter, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, ctxtFilename, tnCopies, gcTelnoFen, lcReportSelect, gcSetupDate, gcSetupTime, lcReportNo, lcReportType, _listGetClientBillDerEntity, objClientBillFilterCriteria, _listGetClientBill, tnEntireDates, tdStartDate, tdEndDate, tnEntireAccounts, tnIgnoreConfirm, OptionType, 0, tnProductcode, tlPrintatho);
+                    } else {
                         MainReportsServiceClient serviceClient = ServiceFactory.CreateMainReportsClient();
                         // The service signature has no counterpart for the literal 0 passed above.
                         // tnProductcode follows OptionType directly.
@@ -363,7 +384,11 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The in-process method name differs from the service operation name, but
+                        // both take the same thirty arguments in the same order.
+                        completion.mResult = new BLL.BLLTrialBalance(client.CurrentUserObj).getFinsummaryDosFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tdCashBillDate, tdFoBillDate, gcTelnoFen, lcReportSelect, lcBalCheck, lcReportNo, lcReportType, ctxtFilename, tnCopies, gcSetupDate, gcSetupTime, OptType);
+                    } else {
                         MainReportsServiceClient serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.getFinanceBillDosFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnEntireexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tcFirmFilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tdCashBillDate, tdFoBillDate, gcTelnoFen, lcReportSelect, lcBalCheck, lcReportNo, lcReportType, ctxtFilename, tnCopies, gcSetupDate, gcSetupTime, OptType);
                     }
@@ -435,7 +460,13 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The business-layer result is copied into a new List<string> so that both
+                        // paths yield the same type. If that result is null, the List constructor
+                        // throws ArgumentNullException. The catch below then reports it as the
+                        // event's Error.
+                        completion.mResult = new System.Collections.Generic.List<string>(new BLL.bllMarginStatus(client.CurrentUserObj).GetDataMarginexcircallPDF(tnLatestcircular, tdEnddate, tcMainstring, tcSubstring, tcClispecfilter, tdTodaydate, tdBentopooldate, tnAngleselection, tcClientfilter, tnIncludePoastocks, tnScripvarmargin, tnPersonalstocks, tdT1receiptsdate, tnClearbalance, tnEntireexchange, tcExchangetype, tdMarketdate, tdVardate, tnMasterstock, tcClientNameFilter, tnExcludeeconfirm, FileMiddleName, tnCustomreport, reportTypeName, tnPrintonlybounced, tnPrintonlyFailures, tnIgnoreinstitution, tnMasterAsAddition, tnBenToPoolActual, tnIgnorecusaaccount, tdBentopoolenddate, tnIncludelasclientstock, tnSegment, tnPersonalvalfactor, tnUseAgreementNumber));
+                    } else {
                         MainReportsServiceClient serviceClient = ServiceFactory.CreateMainReportsClient();
                         // The remote proxy already returns List<string>, so no copy is made on
                         // this path.
@@ -514,7 +545,12 @@ namespace FenraTo.MainReportProxy {
                 completion.ClientDet = null;
                 completion.loCompanyDetails = "";
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The three extra results are ref arguments placed after
+                        // tnIncludelasclientstock and before tnSegment. In the proxy call below
+                        // they are out arguments at the front.
+                        completion.mResult = new BLL.bllMarginStatus(client.CurrentUserObj).Marginexcircall(tnLatestcircular, tdEnddate, tcMainstring, tcSubstring, tcClispecfilter, tdTodaydate, tdBentopooldate, tnAngleselection, tcClientfilter, tnIncludePoastocks, tnScripvarmargin, tnPersonalstocks, tdT1receiptsdate, tnClearbalance, tnEntireexchange, tcExchangetype, tdMarketdate, tdVardate, tnMasterstock, tcClientNameFilter, tnExcludeeconfirm, FileMiddleName, tnCustomreport, tnPrintonlybounced, tnPrintonlyFailures, tnIgnoreinstitution, tnMasterAsAddition, tnBenToPoolActual, tnIgnorecusaaccount, tdBentopoolenddate, tnIncludelasclientstock, ref completion.vXmlFileName, ref completion.ClientDet, ref completion.loCompanyDetails, tnSegment, tnPersonalvalfactor, tnUseAgreementNumber);
+                    } else {
                         MainReportsServiceClient serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Marginexcircall(out completion.vXmlFileName, out completion.ClientDet, out completion.loCompanyDetails, tnLatestcircular, tdEnddate, tcMainstring, tcSubstring, tcClispecfilter, tdTodaydate, tdBentopooldate, tnAngleselection, tcClientfilter, tnIncludePoastocks, tnScripvarmargin, tnPersonalstocks, tdT1receiptsdate, tnClearbalance, tnEntireexchange, tcExchangetype, tdMarketdate, tdVardate, tnMasterstock, tcClientNameFilter, tnExcludeeconfirm, FileMiddleName, tnCustomreport, tnPrintonlybounced, tnPrintonlyFailures, tnIgnoreinstitution, tnMasterAsAddition, tnBenToPoolActual, tnIgnorecusaaccount, tdBentopoolenddate, tnIncludelasclientstock, tnSegment, tnPersonalvalfactor, tnUseAgreementNumber);
                     }
@@ -557,7 +593,11 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // A single date argument. Both paths receive tdTransDate unchanged,
+                        // including its Kind and time part.
+                        completion.mResult = new BLL.bllMarginStatus(client.CurrentUserObj).GetMarginEmailDetails(tdTransDate);
+                    } else {
                         MainReportsServiceClient serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.GetMarginEmailDetails(tdTransDate);
                     }
@@ -602,7 +642,12 @@ namespace FenraTo.MainReportProxy {
                 // ref. The remote call overwrites it through out.
                 completion.tcCsvfile = string.Empty;
                 try {
-                    if (anvz.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (anvz.TwoTier) {
+                        // The CSV file name comes back through the ref argument, and the main
+                        // result comes back as the return value. Both end up on the completion
+                        // object.
+                        completion.mResult = new BLL.bllMarginStatus(anvz.CurrentUserObj).Margincsvexport(tnDatasessionid, tcBackend, tdEnddate, tdTodaydate, tdBentopooldate, tdMarketdate, tdVardate, tcFilepath, ref completion.tcCsvfile, tnScripvarmargin);
+                    } else {
                         MainReportsServiceClient serviceClient = ServiceFactory.CreateMainReportsClient();
                         // The out argument leads here. The remaining inputs follow in the same
                         // order as the in-process call.

@@ -25,7 +25,45 @@ namespace FenraTo.MainReportProxy
             // client made by ServiceFactory. Both branches raise the same event with the same
             // result layout.
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                // The delegate's BeginInvoke runs the body on a thread pool thread. EndInvoke is
+                // never called, so nothing outside this body ever sees its outcome. Every
+                // exception therefore has to be caught inside the body and passed on through the
+                // event.
+                new Action(() =>
+                {
+                    // Declared inside the lambda so each call keeps its own result and error. They
+                    // are captured by the dispatcher callback below, so two calls running at once
+                    // cannot overwrite each other's values.
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    try
+                    {
+                        mResult = new bllMarginStatus(CurrentUserObj).Marginclientdigitallist(tdTransactiondate, tdTranlessdate, tnAngleselection, tnDatasessionid,
+                            tcClientfilter, tcClientnamefilter, tnExcludeeconfirm, tcDigitalprovider, tcFilepath, ExistingZipFileName, tnPrintonlybounced, tnPrintonlyFailures,
+                              tnIgnoreinstitution, tdVardate, tnSegment);
+                    }
+                    catch (Exception ex)
+                    {
+                        // The exception is kept and handed to the handler instead of being
+                        // rethrown. mResult stays null in that case, so handlers should check
+                        // Error before reading the result.
+                        _Exception = ex;
+                    }
+                    // The event is raised on the WPF dispatcher thread, so handlers can update
+                    // controls directly. This relies on Application.Current being set. BeginInvoke
+                    // queues the callback and does not wait, so the worker thread ends without
+                    // waiting for the handlers to run.
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        // If no handler is subscribed, the result is dropped silently. The check
+                        // is made on the dispatcher thread when the callback runs, not at the time
+                        // of the call.
+                        if ((this.MarginclientdigitallistCompleted != null))
+                            this.MarginclientdigitallistCompleted(this, new MarginclientdigitallistCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -119,7 +157,35 @@ namespace FenraTo.MainReportProxy
                 string tcClientfilter, string tcClientNameFilter, int tnExcludeeconfirm, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, DateTime tdVardate, int tnSegment, object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+
+                    try
+                    {
+                        // A fresh zero is passed by ref for every call. Whatever the business
+                        // layer writes back is thrown away when the lambda ends and never reaches
+                        // the handler.
+                        int dataSessionId = 0;
+                        mResult = new bllMarginStatus(CurrentUserObj).MarginClientList(tdTodaydate, tdTranlessdate, tnAngleNumber,
+                        tcClientfilter, tcClientNameFilter, tnExcludeeconfirm, tnPrintonlybounced, tnPrintonlyFailures, tnIgnoreinstitution, tdVardate, tnSegment, ref dataSessionId);
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.MarginClientListCompleted != null))
+                            this.MarginClientListCompleted(this, new MarginClientListCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }), null);
+
+                }).BeginInvoke(null, null);
+            }
             else
             {
                 new Action(() =>
@@ -160,7 +226,33 @@ namespace FenraTo.MainReportProxy
         public void MarginStatusDeclarationDetAsync(object userState = null)
         {
             if (TwoTier)
-            { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            {
+                new Action(() =>
+                {
+                    Exception _Exception = null;
+                    clsZipFile mResult = null;
+                    // Starts as an empty string so the handler always gets a string at Results[1].
+                    // If the call throws before assigning it, the handler receives the empty
+                    // string together with Error.
+                    string DownLoadLocation = string.Empty;
+                    try
+                    {
+                        // The local business layer fills the location through ref, while the
+                        // remote call below uses out. Either way, the value captured here is the
+                        // one passed to the handler.
+                        mResult = new bllMarginStatus(CurrentUserObj).MarginStatusDeclarationDet(ref DownLoadLocation); //document to be downloaded filepath
+                    }
+                    catch (Exception ex)
+                    {
+                        _Exception = ex;
+                    }
+                    Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                    {
+                        if ((this.MarginStatusDeclarationDetCompleted != null))
+                            this.MarginStatusDeclarationDetCompleted(this, new MarginStatusDeclarationDetCompletedEventArgs(new object[] { mResult, DownLoadLocation }, _Exception, false, userState));
+                    }), null);
+                }).BeginInvoke(null, null);
+            }
 
             else
             {

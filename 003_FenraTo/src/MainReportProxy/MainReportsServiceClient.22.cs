@@ -23,7 +23,10 @@ namespace FenraTo.MainReportProxy {
                     // true, the business layer runs in this process under CurrentUserObj.
                     // Otherwise the call goes through a service client.
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllSMS objbllSMS = new BLL.bllSMS(this.CurrentUserObj);
+                        objbllSMS.SendEmailBll(_EmailParam);
+                    }
                     else
                     {
                         // Each call gets its own client from the factory, so calls running at the
@@ -67,7 +70,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllFinanceScreen objbllFinanceScreen = new BLL.bllFinanceScreen(this.CurrentUserObj);
+                        result = objbllFinanceScreen.GetFinancialReportNameBll(objFinanceFilterCriteria, objFinanceGridCriteria);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -102,7 +108,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllConfirmStatement objConfirmStatement = new BLL.bllConfirmStatement(this.CurrentUserObj);
+                        result = objConfirmStatement.getConfirmStatementDosFile(ClientCode, objNotionalPrfLossFilterCriteria, objConfirmStateFilterCriteria);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -134,7 +143,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllNotionalProfitLossDer objNotionalProfitLossDer = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj);
+                        result = objNotionalProfitLossDer.GetConfirmReportNameBll(objNotionalProfitLoss);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -178,7 +190,11 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllClientBillZoom objbllClientBillZoom = new BLL.bllClientBillZoom(this.CurrentUserObj);
+                        // The business layer takes the out values after the inputs.
+                        result = objbllClientBillZoom.Olebilldisplay(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tnIgnoreexchange, tlJustdownload, tlFullscripname, tcClientcode, tcOperationtype, tcFirmValue, out BillZoomTotalDr, out BillZoomTotalCr, out BillZoomTotalNet, out BookTypeName, out SettlementDate);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -221,7 +237,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllStockReg objbllStockReg = new BLL.bllStockReg(this.CurrentUserObj);
+                        result = objbllStockReg.ClientList(lcFilter);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -252,7 +271,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllStockReg objbllStockReg = new BLL.bllStockReg(this.CurrentUserObj);
+                        result = objbllStockReg.DPIDMaster();
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -284,7 +306,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllStockReg objbllStockReg = new BLL.bllStockReg(this.CurrentUserObj);
+                        result = objbllStockReg.BranchMaster();
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -316,7 +341,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllStockReg objbllStockReg = new BLL.bllStockReg(this.CurrentUserObj);
+                        result = objbllStockReg.StockRegister();
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -350,7 +378,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllPOABeneficiaryStock objPOABeneficiaryStock = new BLL.bllPOABeneficiaryStock(this.CurrentUserObj);
+                        result = objPOABeneficiaryStock.setPOAStockinTransit(poaStockintransit, out POAinTransitValue);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -386,7 +417,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
+                        result = objTransactionBook.Basket(tcExchgroupvallan, tcClientfilter, tdTransactiondate);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -421,7 +455,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
+                        result = objTransactionBook.getDosBasket(tcFilename, tdTransactiondate, tnFileType, tncopies, tcfilename, OptionType, out p_OutputType);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -455,7 +492,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
+                        result = objTransactionBook.getTransactionDetails(tdTransactiondate, Optiontyp);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -489,7 +529,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
+                        result = objTransactionBook.getSaudaregisterRefresh(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, Option, tnZeroBrokerage, DtStartDate, DtEndDate, tlIgnoreDate, tcselection, tnIgnoreLMS, tnIgnoreNRI, tnIgnoreSEBIMTF, _SauRegParam);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -521,7 +564,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
+                        result = objTransactionBook.getDematregister(tcSettlementfilter, tcTransactiontype, tdStartdate, tdEnddate, tcScripfilter, tcClientfilter, IsZoom);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -554,7 +600,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
+                        result = objTransactionBook.getDosDematregister(tcSettlementfilter, tcTransactiontype, tdTransactiondate, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, tcScripfilter, tcClientfilter, IsZoom, out p_OutputType);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -587,7 +636,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
+                        result = objTransactionBook.getBrokerage(_Settlement, tdStartdate, tnAngleselection, tcTransactiontype);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
@@ -623,7 +675,10 @@ namespace FenraTo.MainReportProxy {
                 
                 try {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTransactionBook objTransactionBook = new BLL.bllTransactionBook(this.CurrentUserObj);
+                        result = objTransactionBook.getDosSaudaregister(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, tnZeroBrokerage, out p_OutputType, tnOnlyError);
+                    }
                     else
                     {
                         MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();

@@ -39,7 +39,9 @@ namespace FenraTo.MainReportProxy {
                     // under the current user. When false, the same operation goes to the remote
                     // service through a freshly created client. Both paths must return the same
                     // result type, or the shared result field would not compile.
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllPositionSquareOff(client.CurrentUserObj).PositionSquareOff(tdCurrentDate, tdMarketdate, tdIlliquiddate, tdPoadate, tnpreviousyear, tnIgnoresebimtf, tnSebimtfproductcode, tnOnlySebimtf);
+                    } else {
                         // A new service client is made for each call and is never shared between
                         // calls, so concurrent Execute runs do not contend for one channel.
                         serviceClient = ServiceFactory.CreateMainReportsClient();
@@ -110,7 +112,12 @@ namespace FenraTo.MainReportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local business method is spelled AutoPositionSquareoff, while the
+                        // service operation is AutoPositionsqoff. The differing names refer to the
+                        // same operation on the two paths.
+                        result.mResult = new BLL.bllPositionSquareOff(client.CurrentUserObj).AutoPositionSquareoff(tdTrandate, tdMarketdate, tnMinbrokerage, tnBrokpercent, tnBelowmktpercent, tcSqoffmethod, tnMinSquareoffdebit, tnPreviousyear, tnIgnoresebimtf, tnSebimtfproductcode);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.AutoPositionsqoff(tdTrandate, tdMarketdate, tnMinbrokerage, tnBrokpercent, tnBelowmktpercent, tcSqoffmethod, tnMinSquareoffdebit, tnPreviousyear, tnIgnoresebimtf, tnSebimtfproductcode);
                     }
@@ -163,7 +170,9 @@ namespace FenraTo.MainReportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllPositionSquareOff(client.CurrentUserObj).AutoPositionSquareOffSave(tdDfTranDate, tnMinBrok, tnBrokPercentage, tnSquareOFFValue, tnBelowMktPercentage, tcSquareOFFMethod, tnIgnoreAmount, lcXmlFileName);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.AutoPositionsqoffSave(tdDfTranDate, tnMinBrok, tnBrokPercentage, tnSquareOFFValue, tnBelowMktPercentage, tcSquareOFFMethod, tnIgnoreAmount, lcXmlFileName);
                     }
@@ -203,7 +212,11 @@ namespace FenraTo.MainReportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local method is InsertTransitFunds and the service operation is
+                        // InsertTransiFunds. Both names refer to the same import on the two paths.
+                        result.mResult = new BLL.bllPositionSquareOff(client.CurrentUserObj).InsertTransitFunds(fileName, fundDate);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.InsertTransiFunds(fileName, fundDate);
                     }
@@ -240,7 +253,11 @@ namespace FenraTo.MainReportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local method is Autoposreconcile and the service operation is
+                        // AutoposReconcile. These are the same operation on the two paths.
+                        result.mResult = new BLL.bllPositionSquareOff(client.CurrentUserObj).Autoposreconcile(tdTrandate);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.AutoposReconcile(tdTrandate);
                     }
@@ -280,7 +297,11 @@ namespace FenraTo.MainReportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // Register reports go to the transaction-book business class, not the
+                        // position square-off one used above.
+                        result.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getNBFCRegister(tcSettlementfilter, tdStartdate, tdEnddate);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.getNBFCRegister(tcSettlementfilter, tdStartdate, tdEnddate);
                     }
@@ -319,7 +340,9 @@ namespace FenraTo.MainReportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getNotionalRegister(tcSettlementfilter, tdStartdate, tdEnddate);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.getNotionalRegister(tcSettlementfilter, tdStartdate, tdEnddate);
                     }
@@ -357,7 +380,9 @@ namespace FenraTo.MainReportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getPledgeRegister(tdStartdate, tdEnddate);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.getPledgeRegister(tdStartdate, tdEnddate);
                     }
@@ -412,7 +437,11 @@ namespace FenraTo.MainReportProxy {
                 result.XMLFileName = string.Empty;
                 result.ExpFileName = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local method takes the two names by ref in the middle of its
+                        // argument list.
+                        result.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getCashEquivalentBalance(tdStartdate, tdEnddate, tnMargin, tnCustodian, ref result.XMLFileName, ref result.ExpFileName, tnNewformat, tnSummaryfile, tcCommodityfirmnumber, tnExcludepro, tcOption, tnIncludefdrandepi, tnOnlcommodityclients, tcExchangeOperation, tnGrossDebtorsCreditors);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         // The service method returns the same two names as out parameters placed
                         // first. Argument order differs between the paths, so a change to one
@@ -460,7 +489,9 @@ namespace FenraTo.MainReportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getImportedPOAStk(tdStartdate, tdEnddate);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.getImportedPOAStk(tdStartdate, tdEnddate);
                     }
@@ -498,7 +529,9 @@ namespace FenraTo.MainReportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getDematRequestRegister(tdStartdate, tdEnddate);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.getDematRequestRegister(tdStartdate, tdEnddate);
                     }
@@ -546,7 +579,11 @@ namespace FenraTo.MainReportProxy {
                 // assignment, the event then carries an empty string rather than null.
                 result.p_Output = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // Locally, p_Output is passed by ref before the last argument,
+                        // tnOnlyError.
+                        result.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getDosPledgeRegister(tdStartdate, tdEnddate, tcOrderDataby, tnFileType, tncopies, tcfilename, OptionType, ref result.p_Output, tnOnlyError);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         // Remotely, p_Output is the leading out parameter and tnOnlyError is last.
                         // The two argument orders are intentionally different.
@@ -601,7 +638,11 @@ namespace FenraTo.MainReportProxy {
                 // rather than null.
                 result.p_OutputType = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // Locally, p_OutputType is passed by ref as the final argument. Remotely,
+                        // it is the first, out, argument.
+                        result.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getDosNBFCRegister(tdTransactionDate, tcExchangBooktype, tcSettlementfilter, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, ref result.p_OutputType);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.getDosNBFCRegister(out result.p_OutputType, tdTransactionDate, tcExchangBooktype, tcSettlementfilter, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType);
                     }
@@ -653,7 +694,11 @@ namespace FenraTo.MainReportProxy {
                 // rather than null.
                 result.p_OutputType = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // Locally, p_OutputType is passed by ref as the final argument. Remotely,
+                        // it is the leading out argument.
+                        result.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getDosNotionalRegister(tdTransactionDate, tcExchangBooktype, tcSettlementfilter, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, ref result.p_OutputType);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.getDosNotionalRegister(out result.p_OutputType, tdTransactionDate, tcExchangBooktype, tcSettlementfilter, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType);
                     }
@@ -696,7 +741,10 @@ namespace FenraTo.MainReportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The same three arguments in the same order go to both paths.
+                        result.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).SaveDematReqRegister(tcDematReqFile, tdTransactiondate, OptionType);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         result.mResult = serviceClient.SaveDematReqRegister(tcDematReqFile, tdTransactiondate, OptionType);
                     }
@@ -753,7 +801,11 @@ namespace FenraTo.MainReportProxy {
                 // rather than null.
                 result.tcXMLFileName = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // Schedules come from the periodical-balance business class. Locally, the
+                        // XML name is the final ref argument.
+                        result.mResult = new BLL.BLLPLPeriodicalBalance(client.CurrentUserObj).getSchedule(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, ref result.tcXMLFileName);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         // Remotely, the XML name is the leading out argument, followed by the same
                         // seventeen inputs in the same order as the local call.

@@ -24,7 +24,9 @@ namespace FenraTo.MainReportProxy {
                 // in this process under CurrentUserObj. When it is false, a fresh service client
                 // is created for each call. The result type and the event args are the same either
                 // way, so handlers cannot tell the two paths apart.
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.BLLPLPeriodicalBalance(this.CurrentUserObj).getBalanceSheet(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, PreFinancialYear, ref tcXMLFileName);
+                }
                 else {
                     // Each call gets a new client from ServiceFactory instead of using this
                     // instance. That way concurrent report requests do not share one channel. The
@@ -66,7 +68,9 @@ namespace FenraTo.MainReportProxy {
             // Starts empty so a failed or silent local call still reports a non-null file name.
             string tcXMLFileName = string.Empty;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.BLLPLPeriodicalBalance(this.CurrentUserObj).getProfitloss(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, PreFinancialYear, ref tcXMLFileName);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.getProfitloss(out tcXMLFileName, tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, PreFinancialYear);
@@ -91,7 +95,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllSTTAnnexurePrintOut(this.CurrentUserObj).getSttClientSearch(tnAngleSelection, tcFilterString, tnIgnoreconfirm);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.getSttClientSearch(tnAngleSelection, tcFilterString, tnIgnoreconfirm);
@@ -115,7 +121,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.BLLCourierRegister(this.CurrentUserObj).getCourierMasterSearch(tcFilterString, tcOptionType);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.getCourierMasterSearch(tcFilterString, tcOptionType);
@@ -140,7 +148,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.BLLDebitCreditNote(this.CurrentUserObj).getDebitCreditNoteDetails(tcOpType, tcMainstring);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.getDebitCreditNoteDetails(tcOpType, tcMainstring);
@@ -164,7 +174,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.BLLDebitCreditNote(this.CurrentUserObj).getCashBankClient(tcMainstring);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.getCashBankClient(tcMainstring);
@@ -189,7 +201,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllFinanceDematConfirmation(this.CurrentUserObj).Financedigitalclifilter(tcClientFilter, tnSortorder, tdStartdate, tdEnddate, tnOnlyclients, tnAngleselection, tcClientnamefilter, tcDigitalprovider, tnMergeclientmargin, tnPrintacctwithouttran, tnIgnoreinactiveclient, tcFileLocation);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.Financedigitalclifilter(tcClientFilter, tnSortorder, tdStartdate, tdEnddate, tnOnlyclients, tnAngleselection, tcClientnamefilter, tcDigitalprovider, tnMergeclientmargin, tnPrintacctwithouttran, tnIgnoreinactiveclient, tcFileLocation);
@@ -213,7 +227,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllFinanceDematConfirmation(this.CurrentUserObj).GetFinanceDematConfDetails();
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.GetFinanceDematConfDetails();
@@ -238,7 +254,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllFinanceDematConfirmation(this.CurrentUserObj).getClientPrintInformation(tcClientFilter, tnSortOrder, dtStartDate, dtEndDate, tnOnlyClient, tcAngleSelection, tnParticularexchange, tcExchangecode, tnPrintacctwithouttran, tnEconfirmFlag, tnOnlyactiveclients);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.getClientPrintInformation(tcClientFilter, tnSortOrder, dtStartDate, dtEndDate, tnOnlyClient, tcAngleSelection, tnParticularexchange, tcExchangecode, tnPrintacctwithouttran, tnEconfirmFlag, tnOnlyactiveclients);
@@ -264,7 +282,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllFinanceDematConfirmation(this.CurrentUserObj).getClientEmailInformation(tcClientFilter, tnSortOrder, dtStartDate, dtEndDate, tnOnlyClient, tcAngleSelection, tnParticularexchange, tcExchangecode, tnPrintacctwithouttran, tnEconfirmFlag, tnOnlyactiveclients);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.getClientEmailInformation(tcClientFilter, tnSortOrder, dtStartDate, dtEndDate, tnOnlyClient, tcAngleSelection, tnParticularexchange, tcExchangecode, tnPrintacctwithouttran, tnEconfirmFlag, tnOnlyactiveclients);
@@ -289,7 +309,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllFinanceDematConfirmation(this.CurrentUserObj).getClientFDInformation(tcClientFilter, tnSortOrder, dtStartDate, dtEndDate, tnOnlyClient, tcAngleSelection, tnParticularExchange, tcExchangecode, tcMainString, tnPrintacctwithouttran, tnEconfirmFlag, tnOnlyactiveclients);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.getClientFDInformation(tcClientFilter, tnSortOrder, dtStartDate, dtEndDate, tnOnlyClient, tcAngleSelection, tnParticularExchange, tcExchangecode, tcMainString, tnPrintacctwithouttran, tnEconfirmFlag, tnOnlyactiveclients);
@@ -314,7 +336,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllHoldingStatement(this.CurrentUserObj).GetHoldingStatementDetails(tdStartdate, tdEnddate, tcBeneficiaryfilter, tcScripfilter, tnIncludenotionalentries, tnAngleSelection, tcClientfilter, tnchkIncomplete, lcOptionType);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.GetHoldingStatementDetails(tdStartdate, tdEnddate, tcBeneficiaryfilter, tcScripfilter, tnIncludenotionalentries, tnAngleSelection, tcClientfilter, tnchkIncomplete, lcOptionType);
@@ -339,7 +363,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllHoldingStatement(this.CurrentUserObj).DematTransactionReconciliation(tdStartdate, tdEnddate, tcBeneficiaryfilter, tcScripfilter, tcDematfilter, Option);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.DematTransactionReconciliation(tdStartdate, tdEnddate, tcBeneficiaryfilter, tcScripfilter, tcDematfilter, Option);
@@ -363,7 +389,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllContractRegister(this.CurrentUserObj).Contractregister(tdStartdate, tdEnddate, tcOptiontyp);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.Contractregister(tdStartdate, tdEnddate, tcOptiontyp);
@@ -392,7 +420,9 @@ namespace FenraTo.MainReportProxy {
             // it.
             string p_OutputType = string.Empty;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllContractRegister(this.CurrentUserObj).getDosContractregister(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OrderBy, ref p_OutputType);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.getDosContractregister(out p_OutputType, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OrderBy);
@@ -417,7 +447,9 @@ namespace FenraTo.MainReportProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.BLLPaymentDetails(this.CurrentUserObj).getCBCode(tnBatchnumber);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.getCBCode(tnBatchnumber);
@@ -446,7 +478,12 @@ namespace FenraTo.MainReportProxy {
             // null.
             string p_error = string.Empty;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    // _PaymentDetailsSC goes in as an object. On the remote path it is serialized
+                    // for the service, so changes the service makes to it are not seen by the
+                    // caller.
+                    mResult = new BLL.BLLPaymentDetails(this.CurrentUserObj).Chequedetails(tcStartchequeno, tcEndchequeno, tcExportcriteria, tdStartdate, tdEnddate, tnStartPhysicalno, tcCashbankcode, tcRtgsExportFormat, tcAcceptedmode, _PaymentDetailsSC, tnchqprintforreversal, ref p_error);
+                }
                 else {
                     MainReportsServiceClient client = ServiceFactory.CreateMainReportsClient();
                     mResult = client.Chequedetails(out p_error, tcStartchequeno, tcEndchequeno, tcExportcriteria, tdStartdate, tdEnddate, tnStartPhysicalno, tcCashbankcode, tcRtgsExportFormat, tcAcceptedmode, _PaymentDetailsSC, tnchqprintforreversal);

@@ -27,7 +27,13 @@ namespace FenraTo.MainReportProxy {
                     // arguments. Both paths must fill the same locals, because the event args are
                     // built from them either way.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local layer hands the file name back by ref and the service hands it
+                        // back by out. Either way it lands in tcXmlfilename, which starts as
+                        // string.Empty so that a failed call still reports an empty name rather
+                        // than null.
+                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).PaymentBatchReInitilizaion(tnBatch, ref tcXmlfilename);
+                    }
                     else
                     {
                         // A fresh client comes from the factory on every call and is never closed
@@ -74,7 +80,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).SetPaymentBatchReInitilizaion(tcXmlfilename, tnBatch);
+                    }
                     else
                     {
                         p = ServiceFactory.CreateMainReportsClient();
@@ -111,7 +119,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).Chequeexport(lstDetailsFile, ref FilePath, ref vBatchResult);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -148,7 +158,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).createChequeZip(lstFiles);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -179,7 +191,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).getChequeDetails(ldStartDate, ldEndDate, lcMainString, lcOownCode);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -214,7 +228,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).Print(lst, tcLayout, tnIsPlainCheque, tnPrintBankDetails, tnPause, tcBankCode, p_OutputType, ctxtFileName, tnCopies, ref lcResult);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -247,7 +263,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLShareRegPhy(CurrentUserObj).getPhysicalregister(tdStartDate, tdEndDate);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -277,7 +295,11 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The margin, fund release, image and bounced record calls use
+                        // bllTransactionBook on the local path instead of BLLPaymentDetails.
+                        mResult = new BLL.bllTransactionBook(CurrentUserObj).getMargindetails(tdStartdate, tdEnddate, OptionTyp);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -313,7 +335,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllTransactionBook(CurrentUserObj).getDosMargin(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, ref p_OutputType);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -344,7 +368,13 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Locally this calls geFundSecurtiClient, while remotely it calls
+                        // getFundReleaseClient. The names differ but they take the same arguments.
+                        // IsRaiseException is only forwarded here; any exception that results is
+                        // still caught below and passed on in the event.
+                        mResult = new BLL.bllTransactionBook(CurrentUserObj).geFundSecurtiClient(tdTrandate, tdVoucherDate, tnBatchnumber, tcClientcode, tdEndDate, IsRaiseException);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -375,7 +405,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllTransactionBook(CurrentUserObj).getImageSEBI(tdTrandate, ClientCode);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -406,7 +438,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllTransactionBook(CurrentUserObj).getBouncedRecordsPDF(listsebi);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -436,7 +470,11 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The branch, client list and SMS calls use bllSMSDetailReport on the
+                        // local path.
+                        mResult = new BLL.bllSMSDetailReport(CurrentUserObj).getBranchCode(CalledFrom);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -467,7 +505,11 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local method is getclientlist and the remote one is
+                        // getclientlistMainReport, and neither takes an argument besides the user.
+                        mResult = new BLL.bllSMSDetailReport(CurrentUserObj).getclientlist();
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -498,7 +540,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllSMSDetailReport(CurrentUserObj).getSMSDetails(vmodSMSDetailReportparam);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -531,7 +575,11 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Like getDosMargin, this passes back p_OutputType with the zip, in the
+                        // order mResult then p_OutputType.
+                        mResult = new BLL.bllSMSDetailReport(CurrentUserObj).DosSMSDetails(vmodSMSDetailReportparam, ref p_OutputType);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -562,7 +610,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllContractRegister(CurrentUserObj).getZonalCompairDetail(tcoption);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();
@@ -596,7 +646,9 @@ namespace FenraTo.MainReportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllContractRegister(CurrentUserObj).getbrokdatecompare(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter);
+                    }
                     else
                     {
                         a = ServiceFactory.CreateMainReportsClient();

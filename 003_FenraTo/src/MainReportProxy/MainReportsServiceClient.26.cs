@@ -14,7 +14,9 @@ namespace FenraTo.MainReportProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).getdosbrokdatecompare(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter, tnFileType, tncopies, tcfilename, OrderBy, ref p_OutputType);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.getdosbrokdatecompare(out p_OutputType, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter, tnFileType, tncopies, tcfilename, OrderBy);
@@ -38,7 +40,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tcPoaFirmnumber, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tcPoaFirmnumber, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance);
@@ -62,7 +66,9 @@ namespace FenraTo.MainReportProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).DosNbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tcPoaFirmnumber, tdPoadate, tdFinancedate, tdMarketdate, tnFileType, tncopies, tcfilename, OrderBy, ref p_OutputType, tnTransfermodeclearance);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.DosNbfcctrl(out p_OutputType, tnClearbalance, tnClearstocks, tcFirmFilter, tcPoaFirmnumber, tdPoadate, tdFinancedate, tdMarketdate, tnFileType, tncopies, tcfilename, OrderBy, tnTransfermodeclearance);
@@ -88,7 +94,9 @@ namespace FenraTo.MainReportProxy {
                 string tcOutputFile = string.Empty;
                 Model.clsZipFile vFileDetail = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllIVRMaster(this.CurrentUserObj).GetIvrMasterDetails(tcCommodityFirmFilter, ref tcOutputFile, ref vFileDetail);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.GetIvrMasterDetails(out tcOutputFile, out vFileDetail, tcCommodityFirmFilter);
@@ -113,7 +121,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).Dematreversal(tcInternalfilter, tcDematsettlementfilter, tcInternalcode, tdSettleTrDate, tdDematTrDate, tdPurcTrDate);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.Dematreversal(tcInternalfilter, tcDematsettlementfilter, tcInternalcode, tdSettleTrDate, tdDematTrDate, tdPurcTrDate);
@@ -136,7 +146,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).SaveDematreversal(tcXmlFilename, tdTransactiondate, tcInternalcode, tcRevExchange, tcReverseBooktype, tnRevSettlement);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.SaveDematreversal(tcXmlFilename, tdTransactiondate, tcInternalcode, tcRevExchange, tcReverseBooktype, tnRevSettlement);
@@ -159,7 +171,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).Provisionalauctiondr(tnDratleastavg, tcInternalsettlementfilter, tcCashsettlementfilter, tnMarkuppercentage, tdTransactiondate, tnApplystdrate, tnInternalshortage);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.Provisionalauctiondr(tnDratleastavg, tcInternalsettlementfilter, tcCashsettlementfilter, tnMarkuppercentage, tdTransactiondate, tnApplystdrate, tnInternalshortage);
@@ -182,7 +196,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllContractRegister(this.CurrentUserObj).SaveProvauctiondr(tcXmlFilename, tcReversalbooktype, tnRevStockexchange, tdReversalDate);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.SaveProvauctiondr(tcXmlFilename, tcReversalbooktype, tnRevStockexchange, tdReversalDate);
@@ -205,7 +221,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllDigitallySignedReports(this.CurrentUserObj).getreportdetails();
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.getreportdetails();
@@ -228,7 +246,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllDigitallySignedReports(this.CurrentUserObj).getUserProfDownldLoctn();
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.getUserProfDownldLoctn();
@@ -251,7 +271,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 int mResult = 0;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllDigitallySignedReports(this.CurrentUserObj).CheckCommodityFirm();
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.CheckCommodityFirm();
@@ -274,7 +296,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllDigitallySignedReports(this.CurrentUserObj).CombineDatFilesServ(pdfStatuslist, RptLocation);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.CombineDatFilesServ(pdfStatuslist, RptLocation);
@@ -297,7 +321,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).GetOpenPositionLimit(tcOptionName, tcTransDate, tcExchange, tcFilename, tcFileName1, tcFileName2);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.OpenPositionLimit(tcOptionName, tcTransDate, tcExchange, tcFilename, tcFileName1, tcFileName2);
@@ -320,7 +346,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).getExchangeDetails(Option);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.GetExchange(Option);
@@ -343,7 +371,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).GetCALTATRAContract(tcExchangecode, tcBooktypecode, tnSettlement, tcScripmasterfile);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.GetCALTATRAContractSc(tcExchangecode, tcBooktypecode, tnSettlement, tcScripmasterfile);
@@ -366,7 +396,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllTransactionBook(this.CurrentUserObj).PoaTransfer(tcExchangecode, tcBooktypecode, tnSettlement, tcDematsettlementfilter, tdTransactiondate, tcDepository, tcOption);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.PoaTransfer(tcExchangecode, tcBooktypecode, tnSettlement, tcDematsettlementfilter, tdTransactiondate, tcDepository, tcOption);
@@ -389,7 +421,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllTransactionBook(this.CurrentUserObj).PoaTransferadd(tcInstructionxmlfile, tcOption);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.PoaTransferadd(tcInstructionxmlfile, tcOption);
@@ -412,7 +446,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllImportMarginStatement(this.CurrentUserObj).InsertDebarredEntiry(tcFilename, tcOptionName);
+                    }
                     else {
                         MainReportsServiceClient proxyProxy = ServiceFactory.CreateMainReportsClient();
                         mResult = proxyProxy.InsertDebarredEntiry(tcFilename, tcOptionName);

@@ -27,7 +27,9 @@ namespace FenraTo.MainReportProxy {
                     // object, and no service client is created. In the other mode each call builds
                     // a fresh client from ServiceFactory. Both branches call the same operation
                     // with the same arguments, so the result is the same type either way.
-                    if (aorf.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (aorf.TwoTier) {
+                        completion.mResult = new BLL.bllImportMarginStatement(aorf.CurrentUserObj).getImportPinDtls(tcFilename, tcOptionName, lcmainfilename);
+                    } else {
                         // A new client is created for every run, and it is not closed or disposed
                         // anywhere in this method.
                         serviceClient = ServiceFactory.CreateMainReportsClient();
@@ -95,7 +97,9 @@ namespace FenraTo.MainReportProxy {
                 try {
                     // TwoTier is read again on every run rather than cached, so a mode change on
                     // the client takes effect from the next call.
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).Autoholdsettlementinstruction(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange, tnIgnoreauction);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Autoholdsettlementinstruction(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange, tnIgnoreauction);
                     }
@@ -141,7 +145,12 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local logic uses bllTransactionBook with lower-camel
+                        // getInterSettleDelivery, and the remote path calls the proxy method of
+                        // the same name.
+                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).getInterSettleDelivery(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.getInterSettleDelivery(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange);
                     }
@@ -181,7 +190,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).SaveAutoholdtransfer(tcXmlFilename, tdTransactiondate, tbtransferholdtoBen, tdExecutiondate);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SaveAutoholdtransfer(tcXmlFilename, tdTransactiondate, tbtransferholdtoBen, tdExecutiondate);
                     }
@@ -226,7 +237,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).Intersettlementinstruction(tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdExecutiondate, tcDematLesssettlementfilter, tnCdslGrossPayin, tnNsdlGrosspayin, tnBenTransfer, tnPoaTransfer);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Intersettlementinstruction(tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdExecutiondate, tcDematLesssettlementfilter, tnCdslGrossPayin, tnNsdlGrosspayin, tnBenTransfer, tnPoaTransfer);
                     }
@@ -268,7 +281,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).FoTradeconfirmation(tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcTradefile, tcBooktype, tcExchangeOperation);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.FoTradeconfirmation(tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcTradefile, tcBooktype, tcExchangeOperation);
                     }
@@ -306,7 +321,11 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local method name differs from the service name, so a rename on one
+                        // side does not carry over to the other.
+                        completion.mResult = new BLL.bllImportHairCut(client.CurrentUserObj).GetImportInactScrip(tcFilename, tcExch);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.ImportInactScrip(tcFilename, tcExch);
                     }
@@ -343,7 +362,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllJournalRegister(client.CurrentUserObj).getBudgetDetails(Param);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.getBudgetDetails(Param);
                     }
@@ -381,7 +402,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllJournalRegister(client.CurrentUserObj).SaveBudget(tcFilename, inapplybudget, icstartmonth);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SaveBudget(tcFilename, inapplybudget, icstartmonth);
                     }
@@ -417,7 +440,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).SaveAutointersettleinst(_Param);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SaveAutointersettleinst(_Param);
                     }
@@ -451,7 +476,11 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local logic lives in bllPaymentDetail, unlike its neighbours,
+                        // although the remote call goes to the same reports service.
+                        completion.mResult = new BLL.bllPaymentDetail(client.CurrentUserObj).getMutFundNotRegister();
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.getMutFundNotRegister();
                     }
@@ -490,7 +519,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllImportMarginStatement(client.CurrentUserObj).ImportPTSTInfo(tcFilename, tdTransactionDate, lstMarginOption);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.ImportPTSTInfo(tcFilename, tdTransactionDate, lstMarginOption);
                     }
@@ -534,7 +565,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).Subscriptionchargesstatus(tdTransactiondate, tdStartdate, tdEnddate, tdMarketdate, tcOptiontyp, tnOnlyError, tnAddmethod, tcSelection);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Subscriptionchargesstatus(tdTransactiondate, tdStartdate, tdEnddate, tdMarketdate, tcOptiontyp, tnOnlyError, tnAddmethod, tcSelection);
                     }
@@ -570,7 +603,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllTransactionBook(client.CurrentUserObj).SaveSebiExcep(_Param);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SaveSebiExcep(_Param);
                     }
@@ -607,7 +642,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllContractRegister(client.CurrentUserObj).Sebimtfctrl(_Param);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Sebimtfctrl(_Param);
                     }
@@ -641,7 +678,9 @@ namespace FenraTo.MainReportProxy {
                 try {
                     // The local and remote method names use the SEBIMTF_ form, which differs from
                     // the class name.
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllContractRegister(client.CurrentUserObj).SEBIMTF_Malphodo(_Param);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SEBIMTF_Malphodo(_Param);
                     }
@@ -675,7 +714,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllContractRegister(client.CurrentUserObj).SEBIMTF_MalphodoExport(_Param);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.SEBIMTF_MalphodoExport(_Param);
                     }
@@ -707,7 +748,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllContractRegister(client.CurrentUserObj).Sebimtfctrlbreakup(_Param);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.Sebimtfctrlbreakup(_Param);
                     }
@@ -751,7 +794,9 @@ namespace FenraTo.MainReportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllPrintingcharges(client.CurrentUserObj).getPrintingChargesdet(tdStartdate, tdEnddate, tcCgstchargecode, tcSgstchargecode, tcIgstchargecode, tcUgstchargecode, tcExchangecode, tcBooktypecode);
+                    } else {
                         serviceClient = ServiceFactory.CreateMainReportsClient();
                         completion.mResult = serviceClient.getprintingchrgdet(tdStartdate, tdEnddate, tcCgstchargecode, tcSgstchargecode, tcIgstchargecode, tcUgstchargecode, tcExchangecode, tcBooktypecode);
                     }

@@ -156,7 +156,9 @@ namespace FenraTo.MainReportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBankRecoSummary(CurrentUserObj).ExportExcBankAccBal(tdTransactiondate, tcXmlFile, tccircularid, tcDocpath, tcoptiontype, cscripcode, out excdownload);
+                    }
                     else
                     {
                         MainReportsServiceClient reportsClient = ServiceFactory.CreateMainReportsClient();

@@ -13,7 +13,9 @@ namespace FenraTo.MainReportProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllTransactionBook(this.CurrentUserObj).getDosDailyTransaction(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, ref p_OutputType, DtStartDate, DtEndDate);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getDailyTransactionDos(out p_OutputType, tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, DtStartDate, DtEndDate);
                     }
@@ -34,7 +36,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 string mResult = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllTransactionBook(this.CurrentUserObj).SavePendingtoInProcess();
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.LDSave_DematPenToInProc();
                     }
@@ -55,7 +59,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllCashBankStatement(this.CurrentUserObj).getCashBankStatDetail(PreFinancialYear);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getCashBankStatDetail(PreFinancialYear);
                     }
@@ -76,7 +82,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllCashBankStatement(this.CurrentUserObj).getCashBankStatRefresh(tcCashbankcode, tdStartdate, tdEnddate, tnOpeningbalance, OptionTyp, PreFinancialYear);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getCashBankStatRefresh(tcCashbankcode, tdStartdate, tdEnddate, tnOpeningbalance, OptionTyp, PreFinancialYear);
                     }
@@ -98,7 +106,9 @@ namespace FenraTo.MainReportProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllCashBankStatement(this.CurrentUserObj).getDosCBankStatement(tcCashbankcode, tdStartdate, tdEnddate, tnOpeningbalance, tcBankName, OptionTyp, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear, ref p_OutputType);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getDosCBankStatement(out p_OutputType, tcCashbankcode, tdStartdate, tdEnddate, tnOpeningbalance, tcBankName, OptionTyp, tnFileType, tncopies, tcFirmname, tcfilename, PreFinancialYear);
                     }
@@ -119,7 +129,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBankRecoStatement(this.CurrentUserObj).getBankRecoClient(PreFinancialYear);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getBankRecoClient(PreFinancialYear);
                     }
@@ -140,7 +152,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBankRecoStatement(this.CurrentUserObj).getBankreco(tcBankcode, tdOpendate, tnRecomade, PreFinancialYear, tnUsevaluedate);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getBankreco(tcBankcode, tdOpendate, tnRecomade, PreFinancialYear, tnUsevaluedate);
                     }
@@ -162,7 +176,9 @@ namespace FenraTo.MainReportProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBankRecoStatement(this.CurrentUserObj).getDosBankreco(tcBankcode, tcBankName, tdOpendate, tnRecomade, tcfilename, tncopies, tnFileType, tcFirmname, gcSetupDate, gcSetupTime, PreFinancialYear, ref p_OutputType);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getDosBankreco(out p_OutputType, tcBankcode, tcBankName, tdOpendate, tnRecomade, tcfilename, tncopies, tnFileType, tcFirmname, gcSetupDate, gcSetupTime, PreFinancialYear);
                     }
@@ -183,7 +199,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllCashBankRegi(this.CurrentUserObj).getCashBankRegi(tnClientAngleselection, OptionName, PreFinancialYear);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getCashBankRegi(tnClientAngleselection, OptionName, PreFinancialYear);
                     }
@@ -205,7 +223,9 @@ namespace FenraTo.MainReportProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllCashBankRegi(this.CurrentUserObj).getcashbankdetails(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, ref p_OutputType, p_XmlFileName, lcDosFileName, tnCopies, ctxtFileName, tncopgReportoutput, PreFinancialYear);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getcashbankdetails(out p_OutputType, tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, p_XmlFileName, lcDosFileName, tnCopies, ctxtFileName, tncopgReportoutput, PreFinancialYear);
                     }
@@ -226,7 +246,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllCashBankRegi(this.CurrentUserObj).getcashbankDos(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tcBranchcode, tnProductcode, p_OutputType, p_XmlFileName, lcDosFileName, tnCopies, tcCashbankName, tncopgReportoutput, tnEntireexchange, tnEntirebranch, TelnoFen, tnEntFirm, Firmname, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcproductDisp, PreFinancialYear);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getcashbankDos(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tcBranchcode, tnProductcode, p_OutputType, p_XmlFileName, lcDosFileName, tnCopies, tcCashbankName, tncopgReportoutput, tnEntireexchange, tnEntirebranch, TelnoFen, tnEntFirm, Firmname, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcproductDisp, PreFinancialYear);
                     }
@@ -248,7 +270,9 @@ namespace FenraTo.MainReportProxy {
                 string mResult = null;
                 string LcFileNamePath = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllCashBankRegi(this.CurrentUserObj).UpdateProcessGrid(selectItem, BancrecoYN, nchkEntNarr, ccboCbcode, loNarration1, loNarration2, loNarration3, loNarration4, NPRODUCTCODE, RevDtEntDt, PickupSearies, ref LcFileNamePath);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.UpdateProcessGrid(out LcFileNamePath, selectItem, BancrecoYN, nchkEntNarr, ccboCbcode, loNarration1, loNarration2, loNarration3, loNarration4, NPRODUCTCODE, RevDtEntDt, PickupSearies);
                     }
@@ -270,7 +294,9 @@ namespace FenraTo.MainReportProxy {
                 Model.clsZipFile mResult = null;
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBankRecoSummary(this.CurrentUserObj).getDosBankrecoSummary(tdRecouptodate, tnRecomade, tnFileType, tncopies, tcFirmname, tcfilename, ref p_OutputType, tnDaytodaypledge, tcCommodityfirmnumber, PreFinancialYear, tnMg13varfile);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getDosBankrecoSummary(out p_OutputType, tdRecouptodate, tnRecomade, tnFileType, tncopies, tcFirmname, tcfilename, tnDaytodaypledge, tcCommodityfirmnumber, PreFinancialYear, tnMg13varfile);
                     }
@@ -293,7 +319,9 @@ namespace FenraTo.MainReportProxy {
                 string cFileName1 = string.Empty;
                 string cFilefinalsegregationalloc = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBankRecoSummary(this.CurrentUserObj).getBankrecoSummaryDetails(_Param, ref cFileName1, ref cFilefinalsegregationalloc);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getBankrecoSummaryDetails(out cFileName1, out cFilefinalsegregationalloc, _Param);
                     }
@@ -314,7 +342,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllCashBankLOGreg(this.CurrentUserObj).getCashBankLOGRegiDeatils();
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getCashBankLOGRegiDeatils();
                     }
@@ -335,7 +365,9 @@ namespace FenraTo.MainReportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllCashBankLOGreg(this.CurrentUserObj).getCashCankLOGregRefresh(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnAngleselection, PreFinancialYear, false);
+                    } else {
                         client = ServiceFactory.CreateMainReportsClient();
                         mResult = client.getCashCankLOGregRefresh(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnAngleselection, PreFinancialYear);
                     }

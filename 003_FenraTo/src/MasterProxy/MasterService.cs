@@ -252,7 +252,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBackOffice(this.CurrentUserObj).getReferenceMaster(tcClientCode);
+                    }
                     else
                     {
                         // WCF service call
@@ -301,7 +303,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllSearchData(this.CurrentUserObj).getSeachDetail(lcfilter);
+                    }
                     else
                     {
                         // WCF service call
@@ -354,7 +358,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).ClientMasterUpdate(FileName, UserAction, IsInstitutionMaster);
+                    }
                     else
                     {
                         // WCF service call
@@ -405,7 +411,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getKRADetailsI(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -444,7 +452,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBrokerageDetails(RecordNo);
+                    }
                     else
                     {
                         MasterService mMasterService = ServiceFactory.CreateMasterClient();
@@ -493,7 +503,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getKRADetailsII(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -545,7 +557,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBankandDpDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -597,7 +611,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getInstitutionParameterDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -651,7 +667,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getMinor(RecordNo, ref Clientcode, ref tcClientName);
+                    }
                     else
                     {
                         // WCF service call
@@ -704,7 +722,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBrokerageIDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -756,7 +776,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBrokerageIIDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -808,7 +830,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBrokerageIIIDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -860,7 +884,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getSmsUserDefineDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -912,7 +938,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getOtherDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -964,7 +992,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBillingDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -1016,7 +1046,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getRemissierDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -1068,7 +1100,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getExtraDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -1120,7 +1154,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getSegmentProductDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -1170,7 +1206,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getMasterDetails(_ChkCondition, "");
+                    }
                     else
                     {
                         // WCF service call
@@ -1220,7 +1258,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getBenMasterDetail(cdpcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -1270,7 +1310,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getRemisser1Code(cBranchcode);
+                    }
                     else
                     {
                         // WCF service call
@@ -1322,7 +1364,9 @@ namespace FenraTo.MasterProxy
                 {
                     // Two-tier deployment - direct BLL call
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getGroupingMaster(cBranchcode, OptionName);
+                    }
                     else
                     {
                         // WCF service call
@@ -1372,7 +1416,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientInformation(this.CurrentUserObj).getGroupingDetails(RecordNo, ref Clientcode);
+                    }
                     else
                     {
                         MasterService mMasterService = ServiceFactory.CreateMasterClient();

@@ -228,7 +228,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 bool mResult = false;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.TwoTier == true)) {
+                        BLL.bllAppendInformation objbll = new BLL.bllAppendInformation(CurrentUserObj);
+                        mResult = objbll.CreateFirm(mAppendInformationSC);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.CreateFirm(mAppendInformationSC);
@@ -250,7 +253,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.TwoTier == true)) {
+                        BLL.bllAppendInformation objbll = new BLL.bllAppendInformation(CurrentUserObj);
+                        mResult = objbll.GetFirmList();
+                    }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.GetFirmList();
@@ -272,7 +278,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.TwoTier == true)) {
+                        BLL.bllAppendInformation objbll = new BLL.bllAppendInformation(CurrentUserObj);
+                        mResult = objbll.SaveFirmList(mData);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.SaveFirmList(mData);
@@ -295,7 +304,10 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 string mResultStr = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.TwoTier == true)) {
+                        BLL.bllExchangeParameterList objbll = new BLL.bllExchangeParameterList(CurrentUserObj);
+                        mResult = objbll.GetExchangeCode(ref mResultStr, tcOptionType, ref this.RoleButtonArrey);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.GetExchangeCode(out mResultStr, tcOptionType, out this.RoleButton);
@@ -317,7 +329,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.TwoTier == true)) {
+                        BLL.bllExchangeParameterList objbll = new BLL.bllExchangeParameterList(CurrentUserObj);
+                        mResult = objbll.getExchangeparameterchkmkr(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tcBackend, tcDbfalias, tcExchangecode, tcOperation, OptionCheck);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.getExchangeparameterchkmkr(tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tcBackend, tcDbfalias, tcExchangecode, tcOperation, OptionCheck);
@@ -340,7 +355,10 @@ namespace FenraTo.MasterProxy {
                 string mResult = null;
                 string gMessage = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.TwoTier == true)) {
+                        BLL.bllExchangeParameterList objbll = new BLL.bllExchangeParameterList(CurrentUserObj);
+                        mResult = objbll.SetExchangeParameter(vExchangeParameterList, ref gMessage);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.SetExchangeParameter(out gMessage, vExchangeParameterList);
@@ -363,7 +381,10 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 string mResultStr = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.TwoTier == true)) {
+                        BLL.bllExchangeParameterCkrMkr objbll = new BLL.bllExchangeParameterCkrMkr(CurrentUserObj);
+                        mResult = objbll.GetExchangeParameterCode(vCriteria, ref mResultStr);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.GetExchangeParameterCode(out mResultStr, vCriteria);
@@ -386,7 +407,10 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 string mResultStr = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.TwoTier == true)) {
+                        BLL.bllExchangeParameterCkrMkr objbll = new BLL.bllExchangeParameterCkrMkr(CurrentUserObj);
+                        mResult = objbll.GetExchangeParameterCkrMkr(vExchangecode, ref mResultStr);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.GetExchangeParameterCkrMkr(out mResultStr, vExchangecode);
@@ -409,7 +433,10 @@ namespace FenraTo.MasterProxy {
                 string mResult = null;
                 string gMessage = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.TwoTier == true)) {
+                        BLL.bllExchangeParameterCkrMkr objbll = new BLL.bllExchangeParameterCkrMkr(CurrentUserObj);
+                        mResult = objbll.SetExchangeParameterCkrMkr(vExchangeParameterCkrMkrList, vCnvrtFlds_02YN, vCnvrtFlds_YN20, naspuniqueid, ref gMessage);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.SetExchangeParameterCkrMkr(out gMessage, vExchangeParameterCkrMkrList, vCnvrtFlds_02YN, vCnvrtFlds_YN20, naspuniqueid);
@@ -433,7 +460,10 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile vFileDetail = null;
                 string lcBrokerageOutputFilename = string.Empty;
                 try {
-                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((this.TwoTier == true)) {
+                        BLL.bllFTBrokerageExport objbll = new BLL.bllFTBrokerageExport(CurrentUserObj);
+                        mResult = objbll.GetFTBrokerageExport(tdStartdate, tdEnddate, ref lcBrokerageOutputFilename, tnProducttype, ref vFileDetail);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
                         mResult = objClient.GetFTBrokerageExport(out lcBrokerageOutputFilename, out vFileDetail, tdStartdate, tdEnddate, tnProducttype);

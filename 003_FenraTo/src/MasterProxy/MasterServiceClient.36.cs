@@ -577,7 +577,11 @@ public void GetCommoditySpecificBrowseAsync(string tcMainstring, string tcSubstr
         try {
             // With TwoTier set, the export runs in-process through bllNormalBrokerage for the
             // current user, and no service channel is used.
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+            if (TwoTier) {
+                // Here the output type is passed by ref, while the service path below uses out.
+                // Either way p_OutputType holds the produced value afterwards.
+                mResult = new BLL.bllNormalBrokerage(CurrentUserObj).GetDosNormalBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType, ref p_OutputType);
+            } else {
                 // This path creates a separate client from ServiceFactory instead of using this
                 // instance's channel, so it does not share state with the async wrappers' channel.
                 FenraTo.MasterProxy.MasterService client = ServiceFactory.CreateMasterClient();

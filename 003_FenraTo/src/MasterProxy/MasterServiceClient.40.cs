@@ -22,7 +22,7 @@ namespace FenraTo.MasterProxy {
                     // current user's context or the call goes over the service. A new service
                     // client is created on every remote call.
                     if (TwoTier)
-                     { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                     mResult = new BLL.bllAuditBranchMaster(CurrentUserObj).getAuditBranchMaster(tdStartdate, tdEnddate, tcOperator, tnSelectioncriteria);
                     else
                     { 
                         obj = ServiceFactory.CreateMasterClient();
@@ -64,7 +64,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllBeneficiaryPOAStock(CurrentUserObj).getProductMaster(tcOptionType);
                 else{ 
                     obj = ServiceFactory.CreateMasterClient();
                     mResult = obj.getProductMaster(tcOptionType);
@@ -99,7 +99,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllBeneficiaryPOAStock(CurrentUserObj).getExchangeDetails();
                 else{ 
                     obj = ServiceFactory.CreateMasterClient();
                     mResult = obj.getExchangeDetails();
@@ -133,7 +133,7 @@ namespace FenraTo.MasterProxy {
                 // call sends only the code and option name. Any firm filtering on the remote side
                 // is left to the service.
                 if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllTerminal(CurrentUserObj).getMatchingClientNames(ClientCode , CurrentUserObj.FirmNumber , lcOptionName);
                 else{ 
                     obj = ServiceFactory.CreateMasterClient();
                     mResult = obj.getClientDetials(ClientCode , lcOptionName);
@@ -167,7 +167,7 @@ namespace FenraTo.MasterProxy {
                     Exception _Exception =null;
 
                 try{
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) mResult = new BLL.bllTerminal(CurrentUserObj).InsertTerminal(o);
                     else
                     { 
                         obj = ServiceFactory.CreateMasterClient();
@@ -201,7 +201,7 @@ namespace FenraTo.MasterProxy {
                     Exception _Exception =null;
 
                 try{
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) mResult = new BLL.bllTerminal(CurrentUserObj).UpdateTerminal(o);
                     else
                     { 
                         obj = ServiceFactory.CreateMasterClient();
@@ -234,7 +234,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllTerminal(CurrentUserObj).DeleteTerminal(o);
                     else
                     { 
                         obj = ServiceFactory.CreateMasterClient();
@@ -266,7 +266,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllTerminal(CurrentUserObj).getClientNames(o);
                     else
                     { 
                         obj = ServiceFactory.CreateMasterClient();
@@ -300,7 +300,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllTerminal(CurrentUserObj).getTerminalAccCriteria(strCondition);
                     else {
                     obj = ServiceFactory.CreateMasterClient();
                     mResult = obj.getTerminalAccCriteria(strCondition);
@@ -333,7 +333,14 @@ namespace FenraTo.MasterProxy {
 
                 try{
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }   
+                    {   
+
+                        // The local layer fills RoleButtonArrey by reference. The next line copies
+                        // it into the shared RoleButton list, so RoleButton is replaced on every
+                        // successful load.
+                        mResult = new BLL.bllTerminal(CurrentUserObj).getTerminalDetails( vRecordnumber , AllRecords , ref TotalCount, ref RoleButtonArrey);   
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }   
                     else
                     {
                         obj = ServiceFactory.CreateMasterClient();
@@ -370,7 +377,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllTerminal(CurrentUserObj).getSearchWindow(strFilterCriteria);
                 else {
                     obj = ServiceFactory.CreateMasterClient();
                     mResult = obj.getClientDataForSearch(strFilterCriteria);
@@ -403,7 +410,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllTerminal(CurrentUserObj).getTerminalDetails();
                 else {
                     obj = ServiceFactory.CreateMasterClient();
                     mResult = obj.getWholeTerminalList();
@@ -435,7 +442,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllTerminal(CurrentUserObj).getTerminalDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen, strExchange);
                 else{ 
                         obj = ServiceFactory.CreateMasterClient();
                         mResult = obj.getTerminalDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen, strExchange);
@@ -466,7 +473,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                  if (TwoTier) 
-                     { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                     mResult = new BLL.bllTerminal(CurrentUserObj).getClientsForDeletion();
                 else{ 
                      obj = ServiceFactory.CreateMasterClient();
                      mResult = obj.getClientsForDeletion();
@@ -500,7 +507,12 @@ namespace FenraTo.MasterProxy {
 
                 try{
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }   
+                    {   
+                        // RoleButtonArrey is filled by reference and then copied into the shared
+                        // RoleButton list.
+                        mResult = new BLL.bllPledgeeMaster(CurrentUserObj).GetPledgeeMaster(RecordNum ,AllRecords , tcCalledFor , ref vCount,  ref RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }   
                     else
                     {
                         obj = ServiceFactory.CreateMasterClient();
@@ -536,7 +548,7 @@ namespace FenraTo.MasterProxy {
                 // expects the action second, while the service expects the copy count second. Keep
                 // each call in its own order when changing either signature.
                 if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllPledgeeMaster(CurrentUserObj).getPledgeeDosFile(tcOutputFileName , tcAction , tnNoOfCopies , tcCompnayName);
                 else{ 
                     obj = ServiceFactory.CreateMasterClient();
                     mResult = obj.getPledgeeDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
@@ -567,7 +579,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllPledgeeMaster(CurrentUserObj).GetPledgeeDetails(vPledgeeParam, UserAction);
                 else{ 
                     obj = ServiceFactory.CreateMasterClient();
                     mResult = obj.GetPledgeeDetails(vPledgeeParam, UserAction);
@@ -601,7 +613,12 @@ namespace FenraTo.MasterProxy {
 
                 try{
                    if(TwoTier)
-                   { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                   {
+                       // The local layer fills RoleButtonArrey by reference, and its contents are
+                       // copied into the shared RoleButton list.
+                       mResult = new BLL.bllDerivativeMVM(CurrentUserObj).GetbllDerivativeMVMLoad(RecordNum, AllRecords, OptionName, tcOptionType, ref  vCount, ref RoleButtonArrey);
+                       RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                   }
                    else
                     {
                         obj = ServiceFactory.CreateMasterClient();
@@ -636,7 +653,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if(TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    mResult = new BLL.bllDerivativeMVM(CurrentUserObj).SetDerivativeMVMMarginOpr(exchange,securitycode,appdate,margin,AdditionalLong,AdditionalShort,SpecialLong,SpecialShort,ExpiryDate,ctxtASMmar,OptionName,UserAction);
                 else{ 
                     obj = ServiceFactory.CreateMasterClient();
                     mResult = obj.SetDerivativeMVMMarginOpr(exchange, securitycode, appdate, margin, AdditionalLong, AdditionalShort, SpecialLong, SpecialShort, ExpiryDate, ctxtASMmar, OptionName, UserAction);
@@ -666,7 +683,7 @@ namespace FenraTo.MasterProxy {
 
                 try{
                 if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllDerivativeMVM(CurrentUserObj).getTelnoFen(SearchFilter);
                 else {
                     obj = ServiceFactory.CreateMasterClient();
                     mResult = obj.getTelnoFen(SearchFilter);
@@ -700,7 +717,7 @@ namespace FenraTo.MasterProxy {
                 // As with the pledgee file, the business layer takes the action before the copy
                 // count, while the service takes the copy count first.
                 if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllDerivativeMVM(CurrentUserObj).getMVMDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
                 else{ 
                         obj = ServiceFactory.CreateMasterClient();
                         mResult = obj.getMVMDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);

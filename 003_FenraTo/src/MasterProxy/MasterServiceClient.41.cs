@@ -38,7 +38,9 @@ namespace FenraTo.MasterProxy {
                     // current user object, while the remote path creates a fresh service proxy for
                     // each call. Both paths must return the same result type, or the event
                     // arguments differ by mode.
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllDerivativeMVM(client.CurrentUserObj).getSecurityName(SecurityCode);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.getSecurityName(SecurityCode);
                     }
@@ -98,7 +100,13 @@ namespace FenraTo.MasterProxy {
                 // count is written back.
                 completion.vCount = 0;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local layer fills the shared RoleButtonArrey array by ref, and the
+                        // next line copies it into the RoleButton list that the event hands out,
+                        // so both modes expose the role buttons through the same list.
+                        completion.mResult = new BLL.bllAMLProfileMaster(client.CurrentUserObj).GetbllAMLLoad(RecordNum, AllRecords, tcCalledFor, ref completion.vCount, ref client.RoleButtonArrey);
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         // The remote call writes RoleButton on the client directly through out.
                         // Note that the proxy's parameter order differs from the local call's:
@@ -151,7 +159,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local method takes tcAction second, while the remote proxy below
+                        // takes it last. Keep each order as written, since swapping them would
+                        // pass the output file name or company name in the wrong slot.
+                        completion.mResult = new BLL.bllAMLProfileMaster(client.CurrentUserObj).getAMLDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.getAMLDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
                     }
@@ -193,7 +206,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllAMLProfileMaster(client.CurrentUserObj).GetbllAMLProfileOpr(vAMLParam, UserAction);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.GetAMLProfileCodeeOpr(vAMLParam, UserAction);
                     }
@@ -239,7 +254,13 @@ namespace FenraTo.MasterProxy {
                 // Starting count at zero keeps the reported count defined when the load throws.
                 completion.count = 0;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // As with the other loads, the local layer fills the shared role array and
+                        // it is then copied into RoleButton, so that both modes feed the event
+                        // from RoleButton.
+                        completion.mResult = new BLL.bllHolidayMaster(client.CurrentUserObj).GetHoliday(RecordNum, AllRecords, cALLEDfOR, OptionName, ref completion.count, ref client.RoleButtonArrey);
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.GetHoliday(out completion.count, out client.RoleButton, RecordNum, AllRecords, cALLEDfOR, OptionName);
                     }
@@ -287,7 +308,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllHolidayMaster(client.CurrentUserObj).SetHoliday(HoliDate, HoliDesc, HoliMarket, UserAction, OptionName);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.SetHoliday(HoliDate, HoliDesc, HoliMarket, UserAction, OptionName);
                     }
@@ -332,7 +355,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // Local order is name, action, copies, company, option; the remote order
+                        // below is name, copies, company, action, option. Each must stay matched
+                        // to its own signature.
+                        completion.mResult = new BLL.bllHolidayMaster(client.CurrentUserObj).getHolidayDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName, OptionName);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.getHolidayDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, OptionName);
                     }
@@ -377,7 +405,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllCtclTerminalMaster(client.CurrentUserObj).CtclTermMappingUpdate(tcOptionType, tcExchange, tcTerminal, tcTerminalID, tcDealercode);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.CtclTermMappingUpdate(tcOptionType, tcExchange, tcTerminal, tcTerminalID, tcDealercode);
                     }
@@ -421,7 +451,12 @@ namespace FenraTo.MasterProxy {
                 completion.mResult = null;
                 completion.count = 0;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local method name differs from the remote getCTCLTerminalLoad, but
+                        // both fill count and the role buttons that the event reports.
+                        completion.mResult = new BLL.bllCtclTerminalMaster(client.CurrentUserObj).GetbllCtclTerminalLoad(RecordNum, AllRecords, tcOptionType, ref completion.count, ref client.RoleButtonArrey);
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.getCTCLTerminalLoad(out completion.count, out client.RoleButton, RecordNum, AllRecords, tcOptionType);
                     }
@@ -465,7 +500,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllCtclTerminalMaster(client.CurrentUserObj).getClientName(terminal);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.getClientName(terminal);
                     }
@@ -507,7 +544,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllCtclTerminalMaster(client.CurrentUserObj).GetCTCLTerminalOprbll(vCTCLParam, UserAction);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.GetCTCLTerminalOpr(vCTCLParam, UserAction);
                     }
@@ -548,7 +587,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllCtclTerminalMaster(client.CurrentUserObj).getWholeCTCLDetailsbll(tcOptionName, tcOptionType);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.getWholeCTCLTerminal(tcOptionName, tcOptionType);
                     }
@@ -590,7 +631,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // Locally this is getClientListSearch, remotely getClientListTableCTCL;
+                        // both return the same file-object type, so the event is the same in
+                        // either mode.
+                        completion.mResult = new BLL.bllCtclTerminalMaster(client.CurrentUserObj).getClientListSearch(angle, str2);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.getClientListTableCTCL(angle, str2);
                     }
@@ -633,7 +679,11 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // As in the other output-file calls, tcAction is second locally but last
+                        // remotely.
+                        completion.mResult = new BLL.bllCtclTerminalMaster(client.CurrentUserObj).getCTCLDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.getCTCLDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
                     }
@@ -677,7 +727,10 @@ namespace FenraTo.MasterProxy {
                 completion.mResult = null;
                 completion.count = 0;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllNotesPrefixMaster(client.CurrentUserObj).GetNotesPrefix(RecordNum, AllRecords, tcOptionType, ref completion.count, ref client.RoleButtonArrey);
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.GetNotesPrefix(out completion.count, out client.RoleButton, RecordNum, AllRecords, tcOptionType);
                     }
@@ -728,7 +781,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllNotesPrefixMaster(client.CurrentUserObj).SetNotesPrefix(exchange, booktype, groupcode, settlement, billprefix, contprefix, deliprefix, UserAction);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.SetNotesPrefix(exchange, booktype, groupcode, settlement, billprefix, contprefix, deliprefix, UserAction);
                     }
@@ -771,7 +826,11 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // The local order puts tcAction second; the remote call below puts it
+                        // last.
+                        completion.mResult = new BLL.bllNotesPrefixMaster(client.CurrentUserObj).getNotesDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.getNotesDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
                     }
@@ -814,7 +873,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.bllNotesPrefixMaster(client.CurrentUserObj).GetSettlementDetails(tcExchangecode, tcBooktypecode, tnSettlement);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.getSettlementDetails(tcExchangecode, tcBooktypecode, tnSettlement);
                     }
@@ -859,7 +920,12 @@ namespace FenraTo.MasterProxy {
                 // Zero is the count the event reports if the load throws.
                 completion.count = 0;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        // Copying the shared role array into RoleButton keeps the event payload
+                        // the same in local and remote mode.
+                        completion.mResult = new BLL.bllRiskProfileMaster(client.CurrentUserObj).GetRiskProfile(RecordNum, AllRecords, tcCalledFor, ref completion.count, ref client.RoleButtonArrey);
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    } else {
                         proxy = ServiceFactory.CreateMasterClient();
                         completion.mResult = proxy.GetRiskProfile(out completion.count, out client.RoleButton, RecordNum, AllRecords, tcCalledFor);
                     }

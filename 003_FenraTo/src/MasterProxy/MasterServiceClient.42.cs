@@ -21,7 +21,12 @@ namespace FenraTo.MasterProxy {
                     // process with the current user. Otherwise a new master service client makes
                     // the remote call. Both paths must hand back the same result type.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The business-layer method takes the action before the copy count and
+                        // company name. The service method further down takes it last. Keep each
+                        // argument order matched to its own target when editing.
+                        mResult = new BLL.bllRiskProfileMaster(CurrentUserObj).getRiskProfileDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -60,7 +65,12 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Both paths take the haircut values in the same order: the three B
+                        // levels, then the three A levels, then the user action. Swapping two of
+                        // these doubles would still compile and would store wrong levels.
+                        mResult = new BLL.bllRiskProfileMaster(CurrentUserObj).SetRiskProfile(RiskProfileCode,BHairCutlevel1,BHairCutlevel2,BHairCutlevel3,AHairCutlevel1,AHairCutlevel2,AHairCutlevel3,UserAction);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -92,7 +102,16 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // RoleButtonArrey and RoleButton are members of the class, not locals.
+                        // Every call that fills them overwrites the values another call left
+                        // there.
+                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).GetbllChqBookLoad(RecordNum,AllRecords,out count,out RoleButtonArrey);
+                        // The business layer returns an array, which is copied into a List here.
+                        // That way RoleButton has the same shape as the remote path, which fills
+                        // the list directly.
+                        RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -125,7 +144,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).getBankName();
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -156,7 +177,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).GetChqBookDetails(param, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -187,7 +210,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).getWholeChequeBookbll(tcOptionType);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -217,7 +242,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).getBankListSearch(str2);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient(); 
@@ -248,7 +275,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllChequeBookMaster(CurrentUserObj).getChequeDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -281,7 +310,12 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllSoftwareBehaviour(CurrentUserObj).CheckSwBehaviourRole(out RoleButtonArrey);
+                        // This mirrors the cheque book load: the array is copied into a List so
+                        // both paths give RoleButton the same type.
+                        RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -312,7 +346,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllSoftwareBehaviour(CurrentUserObj).GetSotwareBehaviour(RecordNum,AllRecords,out count);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -346,7 +382,12 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The argument order must match the business-layer method one for one.
+                        // That includes the second host, login and port group and the trailing
+                        // flags.
+                        mResult = new BLL.bllSoftwareBehaviour(CurrentUserObj).SetSoftwareBehaviour(PanCompulsory,  ThirdPartyCheque,  CheckDuplicateReceiptCheque,  CurrencyMinimum,  DerivativesMinimum,  IncDecMarketRate,  IncDecBrokerage,  IncDecNetrate,  HtmlPassword,  TurnBrokMinimum,  UsePanAsPassword,  InstitutionRateUpdate,  DisAllowCashInstrate,  DisAllowFoInstrate,  FlashZeroBrokerage,  BseAutoCustodian,  RunTurnForInstitution,  ClientExternalInterface,  RestrictAcctAccess,  ChkMakerReceiptAtho,  ChkMakerPaymentAtho,  StateStampCharges,  GraceOnRunning,  MaxBrokAllowed,  CheckerAllowDelete,  DratLeastAvg,  ProMarkUp,  IncludeBF,  PanConfirmation,  InclGlobBrok,  FoAllowNegative,  GenerateClientCode,  FinanceDrColorIndicator,  FinanceCrColorIndicator,  PanCategoryWise,  PrintReceiptVoucher,  PrintPaymentVoucher,  PrintJournalVoucher,  ChkMakerJournalAtho,  ExchangeLogoOptional,  GenerateFamilyCode,  HostName,  LoginUser,  LoginPassword,  PortNumber,  SplitSpanMVM,  IgnorePostingOfCharges,  IgnoreFirmName,  KycNumberOfDays,  CCMCheckerMaker,  DaysBeforeValidity,  RunSepForMut,  SMTPServer,  SMTPLoginName,  SMTPLoginPassword,  SMTPPortNumber,  UnrealizedCredit,  ContractAutoSequenceNumber,  UseInLDFTPTransfer,  GlobalBenToPoolChg,  OFFMarketChg,  IntSettleChg,  PANVerifAddr,  GlobalProductCharge,  Jvsegment,  nAllowOtherIncomeinmis,  HostName1,  LoginUser1,  LoginPassword1,  PortNumber1,  nTplus2ageing,  nTdspercentage,  dClientValidCutoffdate,  nCclposting,  nSPLCLICustodian,  Cqrcodeprovider,  nMultiDPOTP,  NMFSTTDISPLAY,  NGLOBALSUBPOSTING,  NRUNLOTFORINSTITUTION);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -378,7 +419,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).getExchangeSecurityCode();
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -409,7 +452,12 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The business-layer method is named SetbllDerivativeMarketOpr, but its
+                        // arguments line up one to one with the service call below, with the user
+                        // action last.
+                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).SetbllDerivativeMarketOpr(icinternalcode, icscripname, icscripcode, icdemat, icinstrutype, inmultiplier, idexpirydate, infoperiod, iccashsearchcode, inbaseunit, icunitofmeasurement, icunitoftrading, intradeablelot, inpricenumerator, inpricedenominator, inGeneralnumerator, inGeneraldenominator, icBloombergcode, icCusipcode, icSeedolcode, icReuterscode, inCommodityT2T, icExcludeSTT, icExchstockdetail, inRssFee, inagricommodity, icnowcommoditygroup, inphysical, icshortscripname, icexchangetoken, icclearingcode,UserAction);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -440,7 +488,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).SearchDerivativeMarket(lcSearchstring, lcSubString);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
@@ -471,7 +521,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).FillBrowseDetailsExchanges(code);
+                    }
                     else
                     {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();

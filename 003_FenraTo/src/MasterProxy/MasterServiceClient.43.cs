@@ -40,7 +40,9 @@ namespace FenraTo.MasterProxy
                     // service. Both branches must return the same clsZipFile shape, because
                     // handlers do not know which path was used.
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).getbllDerivativeDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen, lcMainString, tnFileType);
+                    }
                     else
                     {
                         // Each call builds its own remote client from ServiceFactory, so
@@ -87,7 +89,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).getbllDerivativeSearch(lcFilter);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -125,7 +129,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDerivativesMarket(CurrentUserObj).GetbllInstrumentName();
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -161,7 +167,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBankMaster(CurrentUserObj).getBankSearch(lcSearchFilter);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -198,7 +206,13 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {                            
+                        // The local layer returns the role buttons as an array in RoleButtonArrey.
+                        // The next line copies it into the RoleButton list, because the completion
+                        // arguments carry the list, not the array.
+                        mResult = new BLL.bllBankMaster(CurrentUserObj).GetNotesPrefix(RecordNum, AllRecords, tcOptionType, out count, out RoleButtonArrey);
+                        this.RoleButton = new List<string>(this.RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -239,7 +253,11 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The seventeen arguments must stay in the same order as in the remote
+                        // call below, because both signatures take them positionally.
+                        mResult = new BLL.bllBankMaster(CurrentUserObj).SetBankMaster(Oowncode, Fibsacct, Address1, Address2, Address3, City, Pincode, AccountNoLength, RTGSBankName, PaymentMode, UserAction, CODINBANKCODE, CLIENCODE, NMAPPING, NDUALMAPPING, NATOMBANK, CATOMBANKCODE);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -275,7 +293,12 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllRTGSBankMaster(CurrentUserObj).GetRTGSBankMaster(RecordNum, AllRecords, tcOptionType, out count, out RoleButtonArrey);
+                        // The array is copied into the list so that both paths leave the same
+                        // field type for the completion arguments.
+                        this.RoleButton = new List<string>(this.RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -310,7 +333,10 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The argument order matches the remote SetRTGSBankMaster call exactly.
+                        mResult = new BLL.bllRTGSBankMaster(CurrentUserObj).SetRTGSBankMaster(RTGSBankName, IFSCCode, Branch, City, State, RTGSBankAddress, MICRcode, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -354,7 +380,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllRTGSBankMaster(CurrentUserObj).getRTGSBankDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -396,7 +424,11 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local path uses the RTGS business class's getBankSearch, while the
+                        // remote path calls getRTGSBankSearch. Both return the RTGS search result.
+                        mResult = new BLL.bllRTGSBankMaster(CurrentUserObj).getBankSearch(lcSearchFilter);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -433,7 +465,11 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllPaymentDetermination(CurrentUserObj).GetPaymentDetermination(RecordNum, AllRecords, tcOptionType, out count, out RoleButtonArrey);
+                        // The array is copied into the list that the completion arguments read.
+                        this.RoleButton = new List<string>(this.RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -473,7 +509,10 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local method keeps the interface's spelling of the name.
+                        mResult = new BLL.bllPaymentDetermination(CurrentUserObj).SetPaymentDetermiantion(BranchHOCode, BankCode, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -517,7 +556,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllPaymentDetermination(CurrentUserObj).getPaymentDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -558,7 +599,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllPaymentDetermination(CurrentUserObj).getPaymentSearch(lcSearchFilter);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -595,7 +638,11 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInvestorGroupMaster(CurrentUserObj).GetInvestorGroup(RecordNum, AllRecords, tcOptionType, out count, out RoleButtonArrey);
+                        // The array is copied into the list that the completion arguments read.
+                        this.RoleButton = new List<string>(this.RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -630,7 +677,10 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The argument order must match the remote SetInvestorGroup call below.
+                        mResult = new BLL.bllInvestorGroupMaster(CurrentUserObj).SetInvestorGroup(InvestorGroupID, InvestorGroupName, Address, City, Pincode, State, Country, Telephone, Fax, EmailID, PanGir, Mobile, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -673,7 +723,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInvestorGroupMaster(CurrentUserObj).getInvestorDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();
@@ -717,7 +769,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllExcWiseSetupParam(CurrentUserObj).GetExcWiseSetupParam(ExchangeCode, Operation);
+                    }
                     else
                     {
                         MasterServiceClient objMasterServiceClient1 = ServiceFactory.CreateMasterClient();

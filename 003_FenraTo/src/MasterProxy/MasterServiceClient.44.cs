@@ -24,7 +24,9 @@ namespace FenraTo.MasterProxy {
                         // In two-tier mode the business layer runs in this process under the
                         // current user's object. Otherwise each call builds a fresh service client
                         // through the factory, so no channel state is shared between calls.
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllExcWiseSetupParam(CurrentUserObj).SetExcWiseSetupParam(CExchangeCode, COperation, CReinitializedContracton, CReinitializedBill, CMainMember, CMembershipCode, CAuthorizedSignatory1, CAuthorizedSignatory2, CSebiRegistrationNumber, NServiceTax, NDeliveryTurnoverTax, NJobbingTurnoverTax, NOtherCharges, CStampOn, NJobStampCharges, CCarryForwardTaxes, CServiceTaxHeader, CTurnoverJobTaxHeader, CTurnoverDelTaxHeader, COtherHeader, CStampHeader, CNsdlClientId, CRoundOffTax, CFaYear, CFuturesClearingCode, CDadLaonRealized, CNsdlDCcode, CCDslDpId, CCDslDpCode, CBrokerageServTaxIncl, CClubTrade, CClubLevel, NPrefTouse, CParentBrokerClubTrade, NDerivativesOtherCharges, NDerivativesStampCharges, NFuturesCharges, COtherChargesInrs, CStampChargesInrs, CToChargesInrs, CCBblDpId, CEnableAddition, NDeliveryStampCharges, CContractBillCombine, CAutoCreateSeries, CToChargeOnStkPrem, CPrintBalance, CAutoCreateScrip, CCdslPrincipalAccount, CNsdlCmBpId, COtherCmBpId, CTaxesOnMarketRate, CAllowCustodianMarkup, CServiceTaxRegistrationNumber, CEarlyPayInAccountNumber, CInternalTerminal, CIgnoreTaxesOnCloseOut, NBatId, CCdslClearingMemberId, NSttexCashJob, NSttexCashDel, NSttexfutJob, CSttCashDelHeader, CSttCashJobHeader, CSttDerJobHeader, COddlotDelCharge, NTMinus, CGlobalMarginSeperate, CMapInId, CDirector1, CDirector2, CDirector3, CDirector4, CDirector5, CAuthorizedSignatory3, CAuthorizedSignatory4, NJobStampOCharges, NDeliveryStampOCharges, NFuturesOwnCharges, CIgnoreBillCharges, NOptTot, CBookEqualBrokerage, CFMCMembership, CTradingMemberExist, NCessCharges, NServTaxOnTurn, NServTaxOnOthers, CComplianceOfficer, CComplianceEmailid, CComplianceContact, CExchangeEmailid, DVerifiedDate, Nverified, NVatCharges, CVatHeader));
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.SetExcWiseSetupParam(CExchangeCode, COperation, CReinitializedContracton, CReinitializedBill, CMainMember, CMembershipCode, CAuthorizedSignatory1, CAuthorizedSignatory2, CSebiRegistrationNumber, NServiceTax, NDeliveryTurnoverTax, NJobbingTurnoverTax, NOtherCharges, CStampOn, NJobStampCharges, CCarryForwardTaxes, CServiceTaxHeader, CTurnoverJobTaxHeader, CTurnoverDelTaxHeader, COtherHeader, CStampHeader, CNsdlClientId, CRoundOffTax, CFaYear, CFuturesClearingCode, CDadLaonRealized, CNsdlDCcode, CCDslDpId, CCDslDpCode, CBrokerageServTaxIncl, CClubTrade, CClubLevel, NPrefTouse, CParentBrokerClubTrade, NDerivativesOtherCharges, NDerivativesStampCharges, NFuturesCharges, COtherChargesInrs, CStampChargesInrs, CToChargesInrs, CCBblDpId, CEnableAddition, NDeliveryStampCharges, CContractBillCombine, CAutoCreateSeries, CToChargeOnStkPrem, CPrintBalance, CAutoCreateScrip, CCdslPrincipalAccount, CNsdlCmBpId, COtherCmBpId, CTaxesOnMarketRate, CAllowCustodianMarkup, CServiceTaxRegistrationNumber, CEarlyPayInAccountNumber, CInternalTerminal, CIgnoreTaxesOnCloseOut, NBatId, CCdslClearingMemberId, NSttexCashJob, NSttexCashDel, NSttexfutJob, CSttCashDelHeader, CSttCashJobHeader, CSttDerJobHeader, COddlotDelCharge, NTMinus, CGlobalMarginSeperate, CMapInId, CDirector1, CDirector2, CDirector3, CDirector4, CDirector5, CAuthorizedSignatory3, CAuthorizedSignatory4, NJobStampOCharges, NDeliveryStampOCharges, NFuturesOwnCharges, CIgnoreBillCharges, NOptTot, CBookEqualBrokerage, CFMCMembership, CTradingMemberExist, NCessCharges, NServTaxOnTurn, NServTaxOnOthers, CComplianceOfficer, CComplianceEmailid, CComplianceContact, CExchangeEmailid, DVerifiedDate, Nverified, NVatCharges, CVatHeader);
@@ -62,7 +64,15 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     Model.clsZipFile mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            // The business layer returns the buttons as an array through the
+                            // shared RoleButtonArrey field. The next line copies it into the
+                            // RoleButton list, so both paths report the same list type. If the
+                            // array comes back null, the List constructor throws, and that is
+                            // reported as the call's error.
+                            mResult = (new BLL.bllDistinctValuation(CurrentUserObj).GetDistinctValuation(out RoleButtonArrey));
+                            RoleButton = new System.Collections.Generic.List<System.String>(RoleButtonArrey);
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             // The remote contract puts its out parameters ahead of the inputs. The
@@ -97,7 +107,9 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     string mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllDistinctValuation(CurrentUserObj).UpDelDistinctValuation(UpdatingString, ROWID));
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.UpDelDistinctValuation(UpdatingString, ROWID);
@@ -128,7 +140,13 @@ namespace FenraTo.MasterProxy {
                     // the error instead of a stale value.
                     int count = 0;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            // In two-tier mode the count and buttons come back through out
+                            // parameters in the trailing positions. The remote call on the other
+                            // branch takes them first.
+                            mResult = (new BLL.bllPaymentDetermination(CurrentUserObj).GetExceptionalDealerBranch(RecordNum, AllRecords, tcOptionType, out count, out RoleButtonArrey));
+                            RoleButton = new System.Collections.Generic.List<System.String>(RoleButtonArrey);
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.GetExceptionalDealerBranch(out count, out RoleButton, RecordNum, AllRecords, tcOptionType);
@@ -160,7 +178,9 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     Model.clsZipFile mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllPaymentDetermination(CurrentUserObj).getBranchCodes());
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.getBranchCodes();
@@ -188,7 +208,9 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     string mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllPaymentDetermination(CurrentUserObj).SetExceptionalDealerBranch(FromBranch, ToBranch, ValidityDate, UserAction));
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.SetExceptionalDealerBranch(FromBranch, ToBranch, ValidityDate, UserAction);
@@ -216,7 +238,13 @@ namespace FenraTo.MasterProxy {
                     Model.clsZipFile mResult = null;
                     int count = 0;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            // Like the other fetches, this writes the shared RoleButtonArrey and
+                            // RoleButton fields from a pool thread. Overlapping fetches on the
+                            // same client can therefore replace each other's button list.
+                            mResult = (new BLL.bllCorporateCtctlDealer(CurrentUserObj).GetCorporateCTCLDealer(RecordNum, AllRecords, tcOptionType, out count, out RoleButtonArrey));
+                            RoleButton = new System.Collections.Generic.List<System.String>(RoleButtonArrey);
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.GetCorporateCTCLDealer(out count, out RoleButton, RecordNum, AllRecords, tcOptionType);
@@ -245,7 +273,9 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     Model.clsZipFile mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllCorporateCtctlDealer(CurrentUserObj).GetBranchDealerCode());
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.getBranchDealerCode();
@@ -272,7 +302,9 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     string mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllCorporateCtctlDealer(CurrentUserObj).SetCorporateCTCLDealer(CTCLGroupCode, CTCLDealerCode, CTCLCurrDealerCode, UserAction));
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.SetCorporateCTCLDealer(CTCLGroupCode, CTCLDealerCode, CTCLCurrDealerCode, UserAction);
@@ -299,7 +331,10 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     Model.clsZipFile mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllFTPrefrenceRiskTempMaster(CurrentUserObj).GetFTPrefrenceRiskTempMaster(tcOptionType, out RoleButtonArrey));
+                            RoleButton = new System.Collections.Generic.List<System.String>(RoleButtonArrey);
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.GetFTPrefrenceRiskTempMaster(out RoleButton, tcOptionType);
@@ -327,7 +362,9 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     string mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllFTPrefrenceRiskTempMaster(CurrentUserObj).SetFTPrefrenceRiskTempMaster(vFTParam, UserAction));
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.SetFTPrefrenceRiskTempMaster(vFTParam, UserAction);
@@ -354,7 +391,9 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     Model.clsZipFile mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllFTPrefrenceRiskTempMaster(CurrentUserObj).CheckConcateString(ConcateString));
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.CheckConcateString(ConcateString);
@@ -380,7 +419,9 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     Model.clsZipFile mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllAccountOpeningLetter(CurrentUserObj).getDocument());
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.getDocument();
@@ -408,7 +449,9 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     Model.clsZipFile mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllAccountOpeningLetter(CurrentUserObj).GetClientListTable(StartDate, EndDate));
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.GetClientListTableAccount(StartDate, EndDate);
@@ -437,7 +480,10 @@ namespace FenraTo.MasterProxy {
                     // vCount starts at zero, so it stays 0 when the fetch throws.
                     int vCount = 0;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllDebarredEntity(CurrentUserObj).GetDebarredDetails(vRecordnumber, AllRecords, tcOptionType, out vCount, out RoleButtonArrey));
+                            RoleButton = new System.Collections.Generic.List<System.String>(RoleButtonArrey);
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.GetDebarredEntity(out vCount, out RoleButton, vRecordnumber, AllRecords, tcOptionType);
@@ -467,7 +513,9 @@ namespace FenraTo.MasterProxy {
                     System.Exception _Exception = null;
                     string mResult = null;
                     try {
-                        if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        if (TwoTier) {
+                            mResult = (new BLL.bllDebarredEntity(CurrentUserObj).UpdateDebarredEntity(vDebarredEntity, useraction));
+                        }
                         else {
                             MasterServiceClient Client = ServiceFactory.CreateMasterClient();
                             mResult = Client.UpdateDebarredEntity(vDebarredEntity, useraction);

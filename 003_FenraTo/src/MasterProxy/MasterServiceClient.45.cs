@@ -29,7 +29,9 @@ namespace FenraTo.MasterProxy
                     // otherwise a remote service client is created. Both branches must return the
                     // same shape so that handlers need not know which path ran.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLL.bllDebarredEntity(CurrentUserObj).UpdateDebarredEntity(strGridRows, vDebarredEntity);
+                    }
                     else
                     {
                         // A new service client is created for each call and is never closed or
@@ -80,7 +82,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDebarredEntity(CurrentUserObj).GetDebarredAccCriteria(searchCriteria);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -125,7 +129,17 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // RoleButtonArrey and RoleButton are instance members, not locals.
+                        // Concurrent calls on the same client can overwrite each other's role list
+                        // before the event is raised.
+                        mResult = new BLL.bllClientBankAccounts(CurrentUserObj).getClients(RecordNumber, 
+                        strClientCode, ref TotalCount, ref RoleButtonArrey);
+                        // The business layer fills an array by ref, and it is copied into a list
+                        // so the TwoTier path matches the remote path, which returns the list
+                        // directly through out.
+                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -166,7 +180,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientBankAccounts(CurrentUserObj).getClientBankDetails(strClientCode);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -207,7 +223,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLL.bllClientBankAccounts(CurrentUserObj).UpdateBankDetails(o, strGridRows);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -248,7 +266,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientBankAccounts(CurrentUserObj).getBankNames();
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -292,7 +312,14 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The TwoTier method is named GetDpDetails, while the remote call is
+                        // GetDpMaster. Do not confuse it with getDpDetails further down, which
+                        // takes report arguments.
+                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpDetails(vRecordnumber,
+                        AllRecords, tcOptiontype, ref vCount, ref RoleButtonArrey);
+                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -334,7 +361,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLL.bllDpMaster(CurrentUserObj).UpdateDpMaster(vDpMaster, useraction);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -371,7 +400,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpAccCriteria(searchCriteria);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -411,7 +442,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpLookupDetails();
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -452,7 +485,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetInternalCode(tcOptionName);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -493,7 +528,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDpMaster(CurrentUserObj).getDpDetails(tcMainString, tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -534,7 +571,11 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllISINMaster(CurrentUserObj).GetISINMasterDetails(tcMainstring, 
+                        ref RoleButtonArrey);
+                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -580,7 +621,11 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllISINMaster(CurrentUserObj).GetDosISINMaster(tcfilename, ctxtAlphaSelFrom,
+                        ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType,
+                        redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname, ref p_OutputType);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -623,7 +668,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllISINMaster(CurrentUserObj).Getcompanylisttbl(tnAngleselection, tcMainstring);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -664,7 +711,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLL.bllISINMaster(CurrentUserObj).ExProcISINMast(vGetProcISINMasterParam, UserAction);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -704,7 +753,10 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllSlipBookMaster(CurrentUserObj).getslipbook(ref RoleButtonArrey);
+                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -747,7 +799,10 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllSlipBookMaster(CurrentUserObj).GetDosSlipMaster(ccboDepository, ccboDepositoryBooktype,
+                        tcfilename, tncopies, tnFileType, nchkentDepo, nchkentSliptype, tcFirmname, ref p_OutputType);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -789,7 +844,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLL.bllSlipBookMaster(CurrentUserObj).ExProcSlipBookMast(vGetProcSlipBookExeParm, UserAction);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -829,7 +886,10 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllVoucharSeriesMaster(CurrentUserObj).getVovSeriesMaster(ref RoleButtonArrey);
+                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();
@@ -870,7 +930,9 @@ namespace FenraTo.MasterProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLL.bllVoucharSeriesMaster(CurrentUserObj).ExProcVovSeriesMast(vGetProcVovSeriesMastExeParm, UserAction);
+                    }
                     else
                     {
                         serviceClient = ServiceFactory.CreateMasterClient();

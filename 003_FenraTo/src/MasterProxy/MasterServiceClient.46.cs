@@ -23,7 +23,9 @@ namespace FenraTo.MasterProxy {
                     // appd.TwoTier chooses in-process business logic over the remote service. Both
                     // branches must fill mResult with the same type, so handlers do not care which
                     // path ran.
-                    if (appd.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (appd.TwoTier) {
+                        completion.mResult = new BLL.bllVoucharSeriesMaster(appd.CurrentUserObj).getClientlisttable(lcBankcode);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getClientlisttable(lcBankcode);
                     }
@@ -74,7 +76,12 @@ namespace FenraTo.MasterProxy {
                     // by ref and then copied into a list. Remotely the list is filled directly
                     // through the out parameter. Both leave Client.RoleButton set for the
                     // completion event.
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllBranchCTCLlimit(Client.CurrentUserObj).getBranchCTCLimit(ref Client.RoleButtonArrey);
+                        // The copy into a List keeps RoleButton the same type on both paths.
+                        // Handlers always receive a list, never the raw array.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         // The out argument writes straight into the shared client field. The value
                         // is read back when the completion event is raised.
@@ -122,7 +129,9 @@ namespace FenraTo.MasterProxy {
                 try {
                     // Only the result is returned here. No role buttons are involved, so
                     // Client.RoleButton is left untouched.
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllBranchCTCLlimit(Client.CurrentUserObj).ExProcBranchCTCLimit(vGetProcBranchCTCLimit, UserAction);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcBranchCTCLimit(vGetProcBranchCTCLimit, UserAction);
                     }
@@ -162,7 +171,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllNEATreaminal(Client.CurrentUserObj).getNEATeminalreg(ref Client.RoleButtonArrey);
+                        // Copies the array filled by ref into a list, so two-tier callers get the
+                        // same shape as remote ones.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         // The remote path fills Client.RoleButton through the out parameter
                         // instead.
@@ -205,7 +219,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllNEATreaminal(Client.CurrentUserObj).ExProcNeatMast(vGetProcNeatParam, UserAction);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcNeatMast(vGetProcNeatParam, UserAction);
                     }
@@ -242,7 +258,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllNBFCPoaClientSlipBMast(Client.CurrentUserObj).getNBFCPoaClientSlipBookMaster(ref Client.RoleButtonArrey);
+                        // Copies the array filled by ref into the list field that the completion
+                        // event reads.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getNBFCPoaClientSlipBookMaster(out Client.RoleButton);
                     }
@@ -283,7 +304,10 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        // Uses the same business object as the slip book master calls.
+                        completion.mResult = new BLL.bllNBFCPoaClientSlipBMast(Client.CurrentUserObj).getClientMaster(tcMainstring);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getClientMaster(tcMainstring);
                     }
@@ -322,7 +346,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllNBFCPoaClientSlipBMast(Client.CurrentUserObj).ExProcNbfcpoaSlipMast(vGetProcsNbfcpoaParam, UserAction);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcNbfcpoaSlipMast(vGetProcsNbfcpoaParam, UserAction);
                     }
@@ -360,7 +386,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllTradingmemberMaster(Client.CurrentUserObj).getTradingmemberMaster(ref Client.RoleButtonArrey);
+                        // Copies the array filled by ref into the list field, so both paths end
+                        // with a List.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getTradingmemberdetails(out Client.RoleButton);
                     }
@@ -401,7 +432,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllTradingmemberMaster(Client.CurrentUserObj).ExProcTradingmemberMast(vGetProcsTradingMemParam, UserAction);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcTradingmemberMast(vGetProcsTradingMemParam, UserAction);
                     }
@@ -439,7 +472,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllTradingmemberMaster(Client.CurrentUserObj).getTraidingClientDetails(tcMainstring);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getTraidingClientDetails(tcMainstring);
                     }
@@ -477,7 +512,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllSMSuseddefinedmesseage(Client.CurrentUserObj).getSMSUseddefinedmessage(OptionTyp);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getSMSUseddefinedmessage(OptionTyp);
                     }
@@ -517,7 +554,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllSMSuseddefinedmesseage(Client.CurrentUserObj).SMSuseddefinedSave(SaveFileName, OptTyp);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.SMSuseddefinedSave(SaveFileName, OptTyp);
                     }
@@ -554,7 +593,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllCustodian(Client.CurrentUserObj).getCustodian(ref Client.RoleButtonArrey);
+                        // Copies the array filled by ref into the list field that the completion
+                        // event reads.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getCustodian(out Client.RoleButton);
                     }
@@ -594,7 +638,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllCustodian(Client.CurrentUserObj).getClientList(tcMainstring);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getClientList(tcMainstring);
                     }
@@ -633,7 +679,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllCustodian(Client.CurrentUserObj).ExProcCustdionMast(vGetProcCustodianParam, UserAction);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcCustdionMast(vGetProcCustodianParam, UserAction);
                     }
@@ -670,7 +718,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllPoacategory(Client.CurrentUserObj).getPoacategory(ref Client.RoleButtonArrey);
+                        // Copies the array filled by ref into the list field, so both paths end
+                        // with a List.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getPoacategory(out Client.RoleButton);
                     }
@@ -711,7 +764,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllPoacategory(Client.CurrentUserObj).ExProcPoacatMast(vGetProcPoacatParam, UserAction);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcPoacatMast(vGetProcPoacatParam, UserAction);
                     }
@@ -750,7 +805,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllEmployerMaster(Client.CurrentUserObj).getEmployer(ref Client.RoleButtonArrey, tcUseraction);
+                        // Copies the array filled by ref into the list field that the completion
+                        // event reads.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getEmployer(out Client.RoleButton, tcUseraction);
                     }
@@ -791,7 +851,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllEmployerMaster(Client.CurrentUserObj).ExProcEmpMast(vGetProcEmpParam, UserAction);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcEmpMast(vGetProcEmpParam, UserAction);
                     }
@@ -828,7 +890,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllProspClientMast(Client.CurrentUserObj).getProspClientDetails(ref Client.RoleButtonArrey);
+                        // Copies the array filled by ref into the list field, so both paths end
+                        // with a List.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.getProspClientDetails(out Client.RoleButton);
                     }
@@ -871,7 +938,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllProspClientMast(Client.CurrentUserObj).ExProcProsClientMast(vGetProcPrClientParam, UserAction);
+                    } else {
                         client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcProsClientMast(vGetProcPrClientParam, UserAction);
                     }

@@ -28,7 +28,13 @@ namespace FenraTo.MasterProxy {
                     // CurrentUserObj. Otherwise a fresh service client from ServiceFactory runs
                     // the call remotely.
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCategoryMaster(CurrentUserObj).getCategoryDetails(Option, out RoleButtonArrey);
+                        // If the business layer leaves the array null, the List constructor throws
+                        // ArgumentNullException. The catch below then records it as the call's
+                        // error.
+                        RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         // A new client is created for each call; this instance is never used for
@@ -81,7 +87,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCategoryMaster(CurrentUserObj).ExProcCategoryMast(vGetProcCategoryParam, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -121,7 +129,12 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local path fills RoleButtonArrey, while the remote path below fills
+                        // RoleButton directly.
+                        mResult = new BLL.bllInstrumentMaster(CurrentUserObj).getInstrumentDetails(out RoleButtonArrey);
+                        RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -164,7 +177,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult=   new BLL.bllInstrumentMaster(CurrentUserObj).getDosInstMast(tcfilename, tncopies, tnFileType, tcFirmname, out p_OutputType);
+                              
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -207,7 +223,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllInstrumentMaster(CurrentUserObj).ExProcInstrumentMast(vGetProcsInstruMastParam, UserAction);
+
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -246,7 +265,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllNarrationMaster(CurrentUserObj).getNarrtionMasterDetails(out RoleButtonArrey);
+                        RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -286,7 +308,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllNarrationMaster(CurrentUserObj).ExProcNarrtionMast(vGetProcsNarrationMastParam, UserAction, OptionName);
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -327,7 +351,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllNarrationMaster(CurrentUserObj).getDosNarrMast(tcfilename, tncopies, tnFileType, tcFirmname, out p_OutputType);
+                        
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -372,7 +399,12 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllEmailFaxAutomate(CurrentUserObj).getEmailButtonEnDe(out RoleButtonArrey);
+                        RoleButton = new List<string>(RoleButtonArrey);
+
+
+                    }
                     else
                     {
                         // This list is replaced on the next line by the service's return value.
@@ -418,7 +450,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllEmailFaxAutomate(CurrentUserObj).getEmailFaxAutomate(tcMainstringClient);
+
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -459,7 +494,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllEmailFaxAutomate(CurrentUserObj).ClientEmailFaxSave(loemailfaxupdate, loemailfaxinsert, saveupdate, clientcode, UserAction);
+
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -505,7 +543,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllEmailFaxAutomate(CurrentUserObj).getEmailFaxAutomateGrid(tcMainstring, DosReport, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname, out p_OutputType);
+
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -548,7 +589,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllOpeningBalances(CurrentUserObj).getOpeningBalDetails();
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -590,7 +633,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllOpeningBalances(CurrentUserObj).getOpeningBalances(tcBranchcode, tcExchangecode, tcProductCode);
+
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -632,7 +678,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllOpeningBalances(CurrentUserObj).OpningBalSave(loOpBal, DrCREqual, ccboBranch, ccboExch, CSEGMENTPERMITTED, FinStartdate, tnProductcode);
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -675,7 +723,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllOpeningBalances(CurrentUserObj).GetDosOpbalMaster(ccboExch, ccboBranch, tcfilename, tncopies, tnFileType, nchkentExch, nchkentBranch, tcFirmname, out p_OutputType);
+
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -717,7 +768,14 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The option type comes before the out array here. The remote call below
+                        // reverses this order.
+                        mResult = new BLL.bllSqOffCtclTerminal(CurrentUserObj).getSqOffCtclTerminalDetails(Optiontyp, out RoleButtonArrey);
+                        RoleButton = new List<string>(RoleButtonArrey);
+
+
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -757,7 +815,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllSqOffCtclTerminal(CurrentUserObj).ExProcSqOffTermMast(vGetProcSqOffTermParam, OptionTyp);
+
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();
@@ -801,7 +862,11 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllSetupParameters(CurrentUserObj).GetSetupParameters(RecordNum, AllRecords, out count, out RoleButtonArrey);
+                        RoleButton = new List<string>(RoleButtonArrey);
+
+                    }
                     else
                     {
                         MasterServiceClient svrClient = ServiceFactory.CreateMasterClient();

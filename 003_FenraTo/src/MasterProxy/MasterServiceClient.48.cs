@@ -45,7 +45,15 @@ namespace FenraTo.MasterProxy {
                                         // client is created for this one call. Both branches must
                                         // receive the same arguments in the same order so the two
                                         // modes behave alike.
-                                        if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                        if ((this.TwoTier == true)) {
+                                        BLL.bllSetupParameters lSetupParameters = new BLL.bllSetupParameters(this.CurrentUserObj);
+                                        // This argument list is positional and very long.
+                                        // Inserting or reordering a parameter here without doing
+                                        // the same in the service call below would silently shift
+                                        // values between same-typed fields, since most of them are
+                                        // strings.
+                                        mResult = lSetupParameters.SetSetupParameters(CBackupDrive, CRunDate, CRunTime, CHelpOn, CCity, CJurisdiction, CContractBillHeader, CTradeTimePrint, DFinancialStartDate, DFinancialEndDate, CPrt80132, DLDStartDate, DLDEndDate, CDosPrintout, CFaYear, CPangir, CLastPage, CFinStatement1, CFinStatement2, CFinStatement3, CFinStatement4, CFinStatement5, CSpecial, CASPEmail, CNewVersion, CFinStatement6, CFinStatement7, CFinStatement8, CDMarkSame, CRoundOffNetAmount, CTurnOverBrokJV, CExcludeAuction, CContractGenerationAttend, CHDFCepay, CIgnoreProDR, CMarginAcrossCompanies, CHyperThreadedMode, CWebsite, CAllowSpecialJV, CPoaStockAcrossCompanies, CPartnerShipFirm, CLDCdslBackOffice, CLDNsdlBackOffice, CBillAbove10000, CDemStatement1, CDemStatement2, CDemStatement3, CDemStatement4,CProductSeperateBrokerage, NNbfcNetWorth,NNbfcClientLimit,NNbfcMinimumBalance, NNbfcBreakupValue,CNFDStartTime,CNFDEndTime,DGlobalStartDate,DGlobalEndDate,CAsianSegmentAccount,CChangeMasterAcctPosting,CMaintainScripwiseCharges,CEmailId,CInstitutionBrokerCode,CSTPPathForFT,CSTPPathForNsdl,CStpPathForNseIT, CCountryNname,NAllowMultiLogin,NAllowSingleSession,NAllowSingleSignOn,NSMSProvider, CAsianFOSegmentAccount,CAsianCurSegmentAccount,CKraCompanyCode,CMarStatement1,CMarStatement2,CMarStatement3,CMarStatement4,CMarStatement5,COmgeoBrokerAcronym,CSTPPathForDerFT,CSTPPathForDerNsdl,CSTPPathForDerNseIT,CSTPPathForOmgeoCash,CSTPPathForOmgeoDer,COmgeoMachineID,CNsdlKRACompanyCode,CDotExKRACompanyCode,CPathForCams,Description,Ccinnumber,CDelRequestEndTime,CChequePath,CNeftPath,CTransferPath,cFicode,cRegioncode,cBranchcode,cIpvorgcode,cEmpCode,NSEBIMTFNETWORTH,naspuniqueid,CIGNOREPANVERIFICATION,strPledgeRequestTime,strPledgeReqendTime,NALTERNETSMSPROVIDER,DITRSTARTCASHDATE,DITRENDCASHDATE,DITRSTARTFODATE,DITRENDFODATE,DITRCASHMARKETDATE,DITRFOMARKETDATE,strUccregdcutoffTime,CLDCCMBACKOFFICE);
+                                        }
                                         else
                                         {
                                         MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -138,7 +146,15 @@ namespace FenraTo.MasterProxy {
                                     int vCount = 0;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllBankPledgeMaster lclsBankPledgeMaster = new BLL.bllBankPledgeMaster(this.CurrentUserObj);
+                                    // In-process mode returns the role list through
+                                    // RoleButtonArrey and copies it into a new List. The remote
+                                    // call below writes straight into the RoleButton field
+                                    // instead. Either way, the field is what the completion reads.
+                                    mResult = lclsBankPledgeMaster.getBankPledgeMaster(vRecordnumber, AllRecords, out vCount, SearchRecord, lcPledgeCode, out RoleButtonArrey);
+                                    this.RoleButton = new List<string>(RoleButtonArrey);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -190,7 +206,10 @@ namespace FenraTo.MasterProxy {
                                     Model.clsZipFile mResult =null;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllBankPledgeMaster lclsBankPledgeMaster = new BLL.bllBankPledgeMaster(this.CurrentUserObj);
+                                    mResult = lclsBankPledgeMaster.SearchBankPledgeMaster(lcSearchstring, lcSubString);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -238,7 +257,10 @@ namespace FenraTo.MasterProxy {
                                     string mResult =null;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllBankPledgeMaster lclsBankPledgeMaster = new BLL.bllBankPledgeMaster(this.CurrentUserObj);
+                                    mResult = lclsBankPledgeMaster.BankPledgeUpdateDelete(tcOptionType, tcPledgeCode, tcPledgeName, tnFunding, tcAgreementNo, tdClosureDt, tcDpCode, tcDpId, tnPreference, tnExchange);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -286,7 +308,10 @@ namespace FenraTo.MasterProxy {
                                     Model.clsZipFile mResult =null;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllBankPledgeMaster lclsBankPledgeMaster = new BLL.bllBankPledgeMaster(this.CurrentUserObj);
+                                    mResult = lclsBankPledgeMaster.getBankPledgeScrip(tcPledgeeCode, tnExchPledge);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -333,7 +358,10 @@ namespace FenraTo.MasterProxy {
                                     string mResult =null;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllBankPledgeMaster lclsBankPledgeMaster =new BLL.bllBankPledgeMaster(this.CurrentUserObj);
+                                    mResult = lclsBankPledgeMaster.BankPledgeScripSave(tcXmlFile, tcPledgeeCode, tcPledgeeName, tnExchPledge);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -396,7 +424,13 @@ namespace FenraTo.MasterProxy {
                                     int vCount = 0;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllBeneficiaryMaster lBeneficiaryMaster = new BLL.bllBeneficiaryMaster(this.CurrentUserObj);
+                                    // The role array is copied into a new List for the field. The
+                                    // business-layer array itself is not kept.
+                                    mResult = lBeneficiaryMaster.GetBeneficiaryMaster(vRecordnumber, AllRecords, out vCount, SearchRecord, lcBendpid, lcBendpcode, tcOptionType, out RoleButtonArrey);
+                                    this.RoleButton = new List<string>(RoleButtonArrey);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -445,7 +479,10 @@ namespace FenraTo.MasterProxy {
                                     Model.clsZipFile mResult =null;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllBeneficiaryMaster lBeneficiaryMaster = new BLL.bllBeneficiaryMaster(this.CurrentUserObj);
+                                    mResult = lBeneficiaryMaster.BeneficiaryMasterDetails();
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -493,7 +530,10 @@ namespace FenraTo.MasterProxy {
                                     string mResult =null;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllBeneficiaryMaster lclsBeneficiaryMaster = new BLL.bllBeneficiaryMaster(this.CurrentUserObj);
+                                    mResult = lclsBeneficiaryMaster.GetBeneficiaryDetails(vBeneficiaryMasterParam, UserAction);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -537,7 +577,10 @@ namespace FenraTo.MasterProxy {
                                     Model.clsZipFile mResult =null;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllBeneficiaryMaster lclsBeneficiaryMaster = new BLL.bllBeneficiaryMaster(this.CurrentUserObj);
+                                    mResult = lclsBeneficiaryMaster.SearchBeneficiaryMaster(lcSearchstring, lcSubString);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -596,7 +639,11 @@ namespace FenraTo.MasterProxy {
                                     Model.clsZipFile mResult =null;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllCTCLterminal lclsCTCLterminal = new BLL.bllCTCLterminal(this.CurrentUserObj);
+                                    mResult = lclsCTCLterminal.getCTCLterminal(out RoleButtonArrey);
+                                    this.RoleButton = new List<string>(RoleButtonArrey);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -644,7 +691,10 @@ namespace FenraTo.MasterProxy {
                                     string mResult =null;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllCTCLterminal lclsCTCLterminal = new BLL.bllCTCLterminal(this.CurrentUserObj);
+                                    mResult = lclsCTCLterminal.ExProcCTCLterminal(vGetProcCTCLtermParam, UserAction);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();
@@ -706,7 +756,10 @@ namespace FenraTo.MasterProxy {
                                     string p_OutputType = string.Empty;
                                     try
                                     {
-                                    if ((this.TwoTier == true)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                    if ((this.TwoTier == true)) {
+                                    BLL.bllCTCLterminal lclsCTCLterminal = new BLL.bllCTCLterminal(this.CurrentUserObj);
+                                    mResult = lclsCTCLterminal.GetDosCTCLTerminal(tcfilename, tncopies, tnFileType, tcFirmname, out p_OutputType);
+                                    }
                                     else
                                     {
                                     MasterClient l_Service = ServiceFactory.CreateMasterClient();

@@ -49,7 +49,9 @@ namespace FenraTo.MasterProxy {
                 // Only one branch runs. TwoTier calls the local business layer directly with the
                 // current user. Otherwise the same call goes through a new service client.
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllDirectClientMaster(this.owner.CurrentUserObj).GetDiectDPmaster(this.DPMainString);
+                    }
                     else {
                         // A new client is created for each call instead of reusing this owner. The
                         // owner's channel is not used from the background thread.
@@ -112,7 +114,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllDirectClientMaster(this.owner.CurrentUserObj).GetMainClient(this.ClientMainString);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetMainClient(this.ClientMainString);
@@ -158,7 +162,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllDirectClientMaster(this.owner.CurrentUserObj).GetInstitutionalClient(this.ClientMainString);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetInstitutionalClient(this.ClientMainString);
@@ -206,7 +212,11 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        // UserAction is passed through unchanged. The business layer decides what
+                        // each action value does.
+                        completion.mResult = new BLL.bllDirectClientMaster(this.owner.CurrentUserObj).ExProcDirectClientMast(this.vGetProcsDirectclientParam, this.UserAction);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.ExProcDirectClientMast(this.vGetProcsDirectclientParam, this.UserAction);
@@ -283,7 +293,12 @@ namespace FenraTo.MasterProxy {
                 completion.mResult = null;
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        // The local layer fills p_OutputType by ref. The remote proxy returns it
+                        // as an out parameter placed first in the argument list. Both write
+                        // straight into the Completion field.
+                        completion.mResult = new BLL.bllDirectClientMaster(this.owner.CurrentUserObj).GetDosDirectClientMaster(this.tcfilename, this.ctxtAlphaSelFrom, this.ctxtAlphaSelTo, this.ctxtCompNamFrom, this.ctxtCompNamTo, this.UDSstr, this.tncopies, this.tnFileType, this.redAlpha, this.redRange, this.redUds, this.chkEntAcc, this.chkAlphaSel, this.tcFirmname, ref completion.p_OutputType);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // Out parameters come before the inputs on the remote signature, which is
@@ -350,7 +365,15 @@ namespace FenraTo.MasterProxy {
                 // count.
                 completion.vCount = 0;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        // Role buttons are written into the owner's shared RoleButtonArrey by ref,
+                        // not into this Completion. The list is rebuilt from that array right
+                        // after, so the event sees a List<string> on both paths.
+                        completion.mResult = new BLL.bllCommodityTurnOver(this.owner.CurrentUserObj).GetCommodityTurnOverView(this.vRecordnumber, this.AllRecords, ref completion.vCount, this.SearchRecord, this.lcOownCode, this.tcOptionType, ref this.owner.RoleButtonArrey);
+                        // This copy must follow the call. Before it, RoleButton still holds
+                        // whatever the previous view job left there.
+                        this.owner.RoleButton = new System.Collections.Generic.List<string>(this.owner.RoleButtonArrey);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // The remote path writes the role list straight into owner.RoleButton as
@@ -408,7 +431,11 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        // p_Error is passed by ref into this worker's own field. The completed
+                        // event carries only the file result.
+                        completion.mResult = new BLL.bllCommodityTurnOver(this.owner.CurrentUserObj).GetCommodityTurnOverBrowse(this.tcMainstring, this.tcSubstring, this.tcOptionType, ref this.p_Error);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // The remote proxy takes p_Error by ref as well, so the same field
@@ -453,7 +480,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllCommodityTurnOver(this.owner.CurrentUserObj).GetCommodityTurnOverExtraDetail();
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCommodityTurnOverExtraDetail();
@@ -501,7 +530,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllCommodityTurnOver(this.owner.CurrentUserObj).GetCommodityTurnOverUpdate(this.vCommodityTurnOverParam, this.UserAction);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCommodityTurnOverUpdate(this.vCommodityTurnOverParam, this.UserAction);
@@ -553,7 +584,14 @@ namespace FenraTo.MasterProxy {
                 completion.mResult = null;
                 completion.vCount = 0;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        // Same role-button pattern as the turnover view. The shared array is
+                        // filled by ref and then copied into the owner's list.
+                        completion.mResult = new BLL.bllCommoditySpecific(this.owner.CurrentUserObj).GetCommoditySpecificView(this.vRecordnumber, this.AllRecords, ref completion.vCount, this.SearchRecord, this.lcOownCode, ref this.owner.RoleButtonArrey);
+                        // This copy is needed so both paths hand a List<string> to the event.
+                        // Removing it leaves the remote-path type only on the remote branch.
+                        this.owner.RoleButton = new System.Collections.Generic.List<string>(this.owner.RoleButtonArrey);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // The count and the role list are out parameters ahead of the inputs on
@@ -609,7 +647,11 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        // p_Error lands in this worker's field by ref and does not reach the
+                        // completed event.
+                        completion.mResult = new BLL.bllCommoditySpecific(this.owner.CurrentUserObj).GetCommoditySpecificBrowse(this.tcMainstring, this.tcSubstring, this.tcOptionType, ref this.p_Error);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCommoditySpecificBrowse(this.tcMainstring, this.tcSubstring, this.tcOptionType, ref this.p_Error);
@@ -652,7 +694,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllCommoditySpecific(this.owner.CurrentUserObj).GetCommoditySpecificExtraDetail();
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCommoditySpecificExtraDetail();
@@ -699,7 +743,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllCommoditySpecific(this.owner.CurrentUserObj).GetCommoditySpecificUpdate(this.vCommoditySpecificParam, this.UserAction);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCommoditySpecificUpdate(this.vCommoditySpecificParam, this.UserAction);
@@ -748,7 +794,12 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        // Letter details come from the liquidation layer. The start date is a
+                        // DateTime passed by value, so this job never reads later changes to the
+                        // caller's date.
+                        completion.mResult = new BLL.balLiquidation(this.owner.CurrentUserObj).GetLiqLetterExtraDetails(this.tdStartDate, this.tcLetterName, this.tcUserState);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetLiqLetterExtraDetails(this.tdStartDate, this.tcLetterName, this.tcUserState);
@@ -791,7 +842,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllCodeChange(this.owner.CurrentUserObj).GetCodeChangeConstraints();
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCodeChangeConstraints();
@@ -838,7 +891,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllCodeChange(this.owner.CurrentUserObj).GetCodeChangeUpdate(this.vCodeChangeParam, this.OptionName);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCodeChangeUpdate(this.vCodeChangeParam, this.OptionName);
@@ -898,7 +953,11 @@ namespace FenraTo.MasterProxy {
                 completion.mResult = null;
                 completion.vCount = 0;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        // Count comes back by ref locally and as the first out parameter remotely.
+                        // Both fill completion.vCount, which stays 0 if the call fails.
+                        completion.mResult = new BLL.bllScripChargesException(this.owner.CurrentUserObj).GetScripChgsException(this.vRecordnumber, this.AllRecords, ref completion.vCount, this.SearchRecord, this.lcExchCode, this.lcScripCode, this.ldStart_date, this.tcOptionType, this.tcOption);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // No role buttons are returned for this view, unlike the commodity views.
@@ -951,7 +1010,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllScripChargesException(this.owner.CurrentUserObj).SearchScripChgsException(this.lcSearchstring, this.lcSubString, this.tcOption);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.SearchScripChgsException(this.lcSearchstring, this.lcSubString, this.tcOption);
@@ -1000,7 +1061,9 @@ namespace FenraTo.MasterProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.owner.TwoTier) {
+                        completion.mResult = new BLL.bllScripChargesException(this.owner.CurrentUserObj).GetScripChgsExceptionUpdate(this.vScripChgsExceptionParam, this.UserAction, this.tcOption);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetScripChgsExceptionUpdate(this.vScripChgsExceptionParam, this.UserAction, this.tcOption);
@@ -1056,7 +1119,11 @@ namespace FenraTo.MasterProxy {
                 // Count preset to 0 so failure reports no records.
                 completion.vCount = 0;
                 try {
-                    if (this.aqan.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.aqan.TwoTier) {
+                        // The local call returns the count by ref. The remote call returns it as
+                        // the first out parameter.
+                        completion.mResult = new BLL.bllPostingAccountDetails(this.aqan.CurrentUserObj).GetPostingAccount(this.vRecordnumber, this.AllRecords, ref completion.vCount, this.SearchRecord, this.lcChargeCode, this.lcOptionType);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetPostingAccount(out completion.vCount, this.vRecordnumber, this.AllRecords, this.SearchRecord, this.lcChargeCode, this.lcOptionType);

@@ -83,7 +83,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllPostingAccountDetails(CurrentUserObj).GetPostingAccountDetail(tcCallModule, out vCBDetail);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -124,7 +126,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllPostingAccountDetails(CurrentUserObj).GetPostAccountDtlUpdate(vPostingAccountDetailSC, UserAction);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -164,7 +168,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						new BLL.bllSpecialTermsConditionBrokerage(CurrentUserObj).SpecialBrokDele(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -205,7 +211,10 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSpecialTermsConditionBrokerage(CurrentUserObj).getSpecialBrokOtherDtls(out this.RoleButtonArrey);
+						this.RoleButton = new List<string>(this.RoleButtonArrey);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -247,7 +256,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSpecialTermsConditionBrokerage(CurrentUserObj).GetSpecialTermsBrokDetails(lcClientCode, tcMainString, tcSubString, out p_Error);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -289,7 +300,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSpecialTermsConditionBrokerage(CurrentUserObj).GetSpecialTermCondBrokerageUpdate(vSpecialTermsConditionBrokParam, UserAction);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -331,7 +344,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllDealerMaster(CurrentUserObj).GetDealerMasterView(vRecordnumber, AllRecords, out vCount, SearchRecord, lcOownCode, lcOptionType, out SearchRecNo);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -375,7 +390,10 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllDealerMaster(CurrentUserObj).GetDealerMasterDetails(out this.RoleButtonArrey);
+						this.RoleButton = new List<string>(this.RoleButtonArrey);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -417,7 +435,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllDealerMaster(CurrentUserObj).SearchDealerMaster(lcSearchstring, lcSubString);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -457,7 +477,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllDealerMaster(CurrentUserObj).GetDealerMasterUpdate(vDealerMasterParam, UserAction);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -496,7 +518,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllBranchMaster(CurrentUserObj).GetBranchMasterView(vRecordnumber, AllRecords, tcOptionType, out vCount, SearchRecord, lcOownCode);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -540,7 +564,10 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllBranchMaster(CurrentUserObj).GetBranchMasterDetails(OptionType, out this.RoleButtonArrey);
+						this.RoleButton = new List<string>(this.RoleButtonArrey);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -582,7 +609,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllBranchMaster(CurrentUserObj).GetBranchMasterUpdate(vBranchMasterParam, UserAction);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -621,7 +650,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).GetSetupBankUniqueNo();
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -663,7 +694,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).GetSetupAccountsMaster(vRecordnumber, AllRecords, out vCount, SearchRecord, lcOownCode, tcOptionType, out CsvFileName, out SearchRecNo);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -708,7 +741,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).GetDosSetupAccountsMaster(lcMainString, tcfilename, tncopies, tnFileType, tcFirmname, out p_OutputType);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -751,7 +786,10 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).GetSetupAccountsDetails(out this.RoleButtonArrey);
+						this.RoleButton = new List<string>(this.RoleButtonArrey);
+					}
 					else
 					{
 						MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -795,7 +833,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).SearchSetupAccountMaster(lcSearchstring, lcSubString);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -834,7 +874,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupAccountsMaster(CurrentUserObj).GetSetupAccountMasterUpdate(vSetupAccountsParam, UserAction);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -877,7 +919,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).GetSetupDividendReferenceMaster(vRecordnumber, AllRecords, out vCount, SearchRecord, lcOownCode, tcOptionType, out SearchRecNo);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -917,7 +961,10 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).GetSetupDividendReferenceDetails(out this.RoleButtonArrey);
+						this.RoleButton = new List<string>(this.RoleButtonArrey);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -956,7 +1003,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).SearchSetupDividendReference(lcSearchstring, lcSubString);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -994,7 +1043,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).GetSetupDividendReferenceUpdate(vSetupDividendReferenceParam, UserAction);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1030,7 +1081,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateDividendAgreement(lcMainCode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1065,7 +1118,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateDividendReferenceRemoval(lcMainCode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1101,7 +1156,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateExchangeRemoval(lcScripcode, lcMaincode, lcSettlementNo, lcExchangeCode, tcSeriesCode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1137,7 +1194,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateExchangeCsvDuplicate(lcScripcode, lcExchangeCode, tcSeriesCode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1172,7 +1231,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateBrokerageSettNoAsync(tnSettnoSearch);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1206,7 +1267,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						new BLL.bllWebPortalBrokerage(CurrentUserObj).WebBrokerageServiceDele(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1241,7 +1304,10 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).getWebPortalBrokOtherDtls(out this.RoleButtonArrey);
+						this.RoleButton = new List<string>(this.RoleButtonArrey);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1278,7 +1344,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).GetWebPortalBrokerageParaUpdate(vWebPortalBrokerageParam, UserAction);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1314,7 +1382,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).GetWebPortalBrokrageParaView(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1351,7 +1421,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).GetWebPortalBrokrageParaEdit(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1386,7 +1458,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						new BLL.bllWebPortalAuthentication(CurrentUserObj).WebAuthenticationDele(tcClientcode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1420,7 +1494,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).GetWebAuthenticationMasterUpdate(vWebPortalAuthenticationParam, UserAction);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1455,7 +1531,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).GetWebAuthenticationMasterView(lcClientCode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1490,7 +1568,9 @@ namespace FenraTo.MasterProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).GetWebAuthenticationMasterEdit(lcClientCode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1526,7 +1606,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).ValidateWebAuthenDuplicate(lcClientCode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;
@@ -1562,7 +1644,9 @@ namespace FenraTo.MasterProxy {
 				{
 
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).ValidateWebAuthenRemoval(lcClientCode);
+					}
 					else
 					{
 							MasterProxy.MasterServiceClient lMasterProxy = null;

@@ -21,7 +21,13 @@ namespace FenraTo.MasterProxy {
                     // process under the current user. False goes through a service client from the
                     // factory. Both branches must fill the same slots.
                     if (this.aqdp.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local business method takes the count and the search record number
+                        // by ref, in the middle of its parameter list. The service call below
+                        // returns them as out parameters at the front. When editing, keep the two
+                        // argument orders matched by name, not by position.
+                        completion.mResult = new BLL.bllCashCompanyMaster(this.aqdp.CurrentUserObj).GetCashCompanyMasterView(this.vRecordnumber, this.AllRecords, ref completion.vCount, this.SearchRecord, this.lcOownCode, this.tcOptionType, ref completion.SearchRecNo);
+                    }
                     else
                     {
                         // A new client is created for every call. The service branch therefore
@@ -105,7 +111,13 @@ namespace FenraTo.MasterProxy {
                     // copies it into a list. The service branch writes the list straight through
                     // its out parameter.
                     if (this.aqdt.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllCashCompanyMaster(this.aqdt.CurrentUserObj).GetCashCompanyMasterDetails(ref this.aqdt.RoleButtonArrey);
+                        // The list constructor throws ArgumentNullException if the array came back
+                        // null. The catch below then reports that as the call's error, even though
+                        // the details were fetched.
+                        this.aqdt.RoleButton = new System.Collections.Generic.List<string>(this.aqdt.RoleButtonArrey);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -192,7 +204,11 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqdx.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local method returns the output type through a trailing ref
+                        // parameter. The service call below returns it as the first out parameter.
+                        completion.mResult = new BLL.bllCashCompanyMaster(this.aqdx.CurrentUserObj).GetDosCashCompanyMaster(this.lcMainString, this.tcfilename, this.tncopies, this.tnFileType, this.tcFirmname, this.tcOrderBy, this.lcStartCode, this.lcEndCode, this.lcStartName, this.lcEndName, ref completion.p_OutputType);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -259,7 +275,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqeb.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllCashCompanyMaster(this.aqeb.CurrentUserObj).SearchCashCompanyMaster(this.lcSearchstring, this.lcSubString);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -319,7 +337,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqef.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllCashCompanyMaster(this.aqef.CurrentUserObj).GetCashCompanyMasterUpdate(this.vCashCompanyMasterParam, this.UserAction);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -397,7 +417,15 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqej.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local method takes vCount, vMaxBrok and RoleButtonArrey as trailing
+                        // ref parameters. The service call takes the matching out parameters
+                        // first, in the same relative order.
+                        completion.mResult = new BLL.bllNormalBrokerage(this.aqej.CurrentUserObj).GetNormalBrokerageView(this.vRecordnumber, this.AllRecords, this.SearchRecord, this.lcOownCode, this.lcDevice, this.lcOptionType, this.lcCalledFor, ref completion.vCount, ref completion.vMaxBrok, ref this.aqej.RoleButtonArrey);
+                        // This copies the role array into the shared list that RaiseCompleted
+                        // reads, so it must run before the dispatch is queued.
+                        this.aqej.RoleButton = new System.Collections.Generic.List<string>(this.aqej.RoleButtonArrey);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -473,7 +501,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqen.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllNormalBrokerage(this.aqen.CurrentUserObj).GetNormalBrokerageUpdate(this.vNormalBrokerageParam, this.UserAction, this.tcOptionType);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -541,7 +571,12 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqer.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // p_Error is passed by ref into this object's own field, not into the
+                        // holder. The event arguments carry only the result, so the handler does
+                        // not receive this value.
+                        completion.mResult = new BLL.bllNormalBrokerage(this.aqer.CurrentUserObj).GetNormalBrokerageBrowse(this.tnAngelSelection, this.tcMainstring, this.tcSubstring, this.tcOptionType, this.tcCalledFor, ref this.p_Error);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -613,7 +648,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqev.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllNormalBrokerage(this.aqev.CurrentUserObj).GetDosNormalBrokerage(this.tcMainstring, this.tcfilename, this.tncopies, this.tnFileType, this.tcStartCode, this.tcEndCode, this.tcOptionType, ref completion.p_OutputType);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -719,7 +756,12 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqfb.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The argument order mirrors the normal brokerage view, with the three
+                        // outputs as trailing ref parameters.
+                        completion.mResult = new BLL.bllDeliveryBrokerage(this.aqfb.CurrentUserObj).GetDeliveryBrokerageView(this.vRecordnumber, this.AllRecords, this.SearchRecord, this.lcOownCode, this.lcDevice, this.lcOptionType, this.lcCalledFor, ref completion.vCount, ref completion.vMaxBrok, ref this.aqfb.RoleButtonArrey);
+                        this.aqfb.RoleButton = new System.Collections.Generic.List<string>(this.aqfb.RoleButtonArrey);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -796,7 +838,11 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqff.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // As in the other browse calls, the error text lands in this object's
+                        // p_Error field and is not forwarded to the handler.
+                        completion.mResult = new BLL.bllDeliveryBrokerage(this.aqff.CurrentUserObj).GetDeliveryBrokerageBrowse(this.tcMainstring, this.tcSubstring, this.tcOptionType, this.tcCalledFor, ref this.p_Error);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -857,7 +903,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqfj.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllDeliveryBrokerage(this.aqfj.CurrentUserObj).GetDeliveryBrokerageUpdate(this.vDeliveryBrokerageParam, this.UserAction, this.lcOptionType);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -927,7 +975,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqfn.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllDeliveryBrokerage(this.aqfn.CurrentUserObj).GetDosDeliveryBrokerage(this.tcMainstring, this.tcfilename, this.tncopies, this.tnFileType, this.tcStartCode, this.tcEndCode, this.tcOptionType, ref completion.p_OutputType);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -997,7 +1047,15 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqfr.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Here vCount sits between AllRecords and SearchRecord in the local
+                        // signature. Its position differs from the service signature and from the
+                        // normal and delivery views.
+                        completion.mResult = new BLL.bllTerminalBrokerage(this.aqfr.CurrentUserObj).GetTerminalBrokerageView(this.vRecordnumber, this.AllRecords, ref completion.vCount, this.SearchRecord, this.lcOownCode, this.tcOptionType, ref this.aqfr.RoleButtonArrey);
+                        // Built from the array just filled, so the handler reads the fresh list on
+                        // the UI thread.
+                        this.aqfr.RoleButton = new System.Collections.Generic.List<string>(this.aqfr.RoleButtonArrey);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -1069,7 +1127,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqfv.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllTerminalBrokerage(this.aqfv.CurrentUserObj).GetTerminalBrokerageBrowse(this.tcMainstring, this.tcSubstring, this.tcOptionType, ref this.p_Error);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -1129,7 +1189,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqfz.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllTerminalBrokerage(this.aqfz.CurrentUserObj).GetTerminalBrokerageUpdate(this.vTerminalBrokerageParam, this.UserAction);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
@@ -1199,7 +1261,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (this.aqgd.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllTerminalBrokerage(this.aqgd.CurrentUserObj).GetDosTerminalBrokerage(this.tcMainstring, this.tcfilename, this.tncopies, this.tnFileType, this.tcStartCode, this.tcEndCode, ref completion.p_OutputType);
+                    }
                     else
                     {
                         client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();

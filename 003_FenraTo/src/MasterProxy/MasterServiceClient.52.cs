@@ -13,7 +13,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if ((TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((TwoTier)) {
+                        mResult = new BLL.bllOptionWriterBrokerage(this.CurrentUserObj).getBSETranBasicDtlsBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         mResult = client.getBSETranBasicDtlsBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
@@ -42,7 +44,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if ((TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((TwoTier)) {
+                        mResult = new BLL.bllOptionWriterBrokerage(this.CurrentUserObj).GetOptionWriterBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         // p_Error is passed by ref on both paths but is not included in the
@@ -70,7 +74,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if ((TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((TwoTier)) {
+                        mResult = new BLL.bllCarryForwardBrokerage(this.CurrentUserObj).GetCarryForwardBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         mResult = client.GetCarryForwardBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
@@ -98,7 +104,13 @@ namespace FenraTo.MasterProxy {
                 int vCount = default(int);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if ((TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((TwoTier)) {
+                        // The turnover business class takes lcDevice before tcOptionType. The
+                        // service call below uses the same relative order after its out
+                        // parameters.
+                        mResult = new BLL.bllTurnOverBrokerage(this.CurrentUserObj).GetTurnoverBrokerageView(vRecordnumber, AllRecords, ref vCount, SearchRecord, lcOownCode, lcDevice, tcOptionType, ref this.RoleButtonArrey);
+                        this.RoleButton = new System.Collections.Generic.List<string>(this.RoleButtonArrey);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         mResult = client.GetTurnoverBrokerageView(out vCount, out this.RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode, lcDevice, tcOptionType);
@@ -127,7 +139,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if ((TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((TwoTier)) {
+                        mResult = new BLL.bllTurnOverBrokerage(this.CurrentUserObj).GetTurnOverBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, tcOptionSelected, ref p_Error);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         mResult = client.GetTurnOverBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, tcOptionSelected, ref p_Error);
@@ -153,7 +167,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 string mResult = default(string);
                 try {
-                    if ((TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((TwoTier)) {
+                        mResult = new BLL.bllTurnOverBrokerage(this.CurrentUserObj).GetTurnOverBrokerageUpdate(vTurnOverBrokerageMasterParam, UserAction, tcOptionType);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         mResult = client.GetTurnOverBrokerageUpdate(vTurnOverBrokerageMasterParam, UserAction, tcOptionType);
@@ -181,7 +197,9 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 string p_OutputType = string.Empty;
                 try {
-                    if ((TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((TwoTier)) {
+                        mResult = new BLL.bllTurnOverBrokerage(this.CurrentUserObj).GetDosTurnOverBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType, ref p_OutputType);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         mResult = client.GetDosTurnOverBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType);
@@ -210,7 +228,13 @@ namespace FenraTo.MasterProxy {
                 int vCount = default(int);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if ((TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((TwoTier)) {
+                        // The local business method is named GetClientScripView, while the service
+                        // method is GetClientScripBrokerageView. Both return the same three
+                        // values.
+                        mResult = new BLL.bllClientScripBrokerage(this.CurrentUserObj).GetClientScripView(vRecordnumber, AllRecords, ref vCount, SearchRecord, lcOownCode, lcScripCode, tcOptionType, ref this.RoleButtonArrey);
+                        this.RoleButton = new System.Collections.Generic.List<string>(this.RoleButtonArrey);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         mResult = client.GetClientScripBrokerageView(out vCount, out this.RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode, lcScripCode, tcOptionType);
@@ -238,7 +262,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if ((TwoTier)) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if ((TwoTier)) {
+                        mResult = new BLL.bllClientScripBrokerage(this.CurrentUserObj).GetClientScripBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
+                    }
                     else {
                         MasterServiceClient client = ServiceFactory.CreateMasterClient();
                         mResult = client.GetClientScripBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);

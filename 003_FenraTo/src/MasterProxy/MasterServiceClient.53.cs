@@ -43,7 +43,10 @@ namespace FenraTo.MasterProxy {
                     // TwoTier selects local business logic built with the current user, and
                     // otherwise a fresh remote client from the factory is used for the call.
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllClientScripBrokerage(owner.CurrentUserObj)
+                            .SearchClientScripBrokerage(lcSearchstring, lcSubString);
+                    }
                     else
                     {
                         // A new remote client is created for each call rather than shared between
@@ -106,7 +109,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllClientScripBrokerage(owner.CurrentUserObj).GetClientScripBrokerageUpdate(
+                         vClientScripBrokerageParam, UserAction);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -161,7 +167,13 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local logic returns the output type through a ref argument, while
+                        // the remote call below returns it as an out parameter in first position.
+                        completion.mResult = new BLL.bllClientScripBrokerage(owner.CurrentUserObj).GetDosClientScripBrokerage(
+                            tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode,
+                            ref completion.p_OutputType);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -210,7 +222,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllClientScripBrokerage(owner.CurrentUserObj).getClientScripCompany(lcSearchstring,
+                            lcSubString);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -257,7 +272,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllClientScripBrokerage(owner.CurrentUserObj).GetClientScripnName(tcSearchType,
+                            tcSearchCode);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -309,7 +327,14 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllConsolidatedScripBrokerage(owner.CurrentUserObj).GetConsolidatedScripView(
+                            vRecordnumber, AllRecords, ref completion.vCount, SearchRecord, lcOownCode, tcOptionType,ref owner.RoleButtonArrey);
+                        // The local logic fills RoleButtonArrey by reference, and a list copy is
+                        // then stored in RoleButton, so the completion event reads the same owner
+                        // field on both paths.
+                        owner.RoleButton = new List<string>(owner.RoleButtonArrey);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -366,7 +391,13 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // p_Error is passed by reference on the job itself, so any value written
+                        // back stays on this job and does not go into the completion.
+                        completion.mResult = new BLL.bllConsolidatedScripBrokerage(owner.CurrentUserObj).GetConsolidatedScripBrkBrowse(
+                            tcMainstring,
+                            tcSubstring, tcOptionType, ref p_Error);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -413,7 +444,11 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllConsolidatedScripBrokerage(owner.CurrentUserObj).GetConsolidatedScripBrokerageUpdate(
+                         vConsolidatedScripBrkParam,
+                           UserAction);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -465,7 +500,15 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllBrokerageSharing(owner.CurrentUserObj).GetBrokerageSharingView(vRecordnumber,
+                            AllRecords,
+                            ref completion.vCount, SearchRecord, lcOownCode, tcOptionType,ref owner.RoleButtonArrey);
+                        // As with the consolidated view, a list copy of the role buttons from the
+                        // local logic is stored on the owner so the completion event reads
+                        // RoleButton on either path.
+                        owner.RoleButton = new List<string>(owner.RoleButtonArrey);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -517,7 +560,13 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // p_Error is passed by reference and stays on the job, and the completion
+                        // event carries only the result.
+                        completion.mResult = new BLL.bllBrokerageSharing(owner.CurrentUserObj).GetBrokerageSharingBrowse(tcMainstring,
+                            tcSubstring,
+                            tcOptionType, ref p_Error);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -565,7 +614,11 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllBrokerageSharing(owner.CurrentUserObj).GetBrokerageSharingUpdate(
+                            vBrokerageSharingMasterParam,
+                            UserAction);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -620,7 +673,11 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllBrokerageSharing(owner.CurrentUserObj).GetDosBrokerageSharing(tcMainstring,
+                            tcfilename,
+                            tncopies, tnFileType, tcStartCode, tcEndCode, ref completion.p_OutputType);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -672,7 +729,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllBrokerageSharing(owner.CurrentUserObj).getNRIFileExpClient(llUCCCategory,
+                            tcFilterString);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -725,7 +785,14 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).GetFamilyDetails(vRecordnumber, AllRecords,
+                            vFamilyCode,
+                            IsLoadCountry, tcOptionType, ref completion.vCount, ref owner.RoleButtonArrey);
+                        // Keeps RoleButton in step with the array filled by the local family
+                        // logic, since the completion event reads only RoleButton.
+                        owner.RoleButton = new List<string>(owner.RoleButtonArrey);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -775,7 +842,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).GetBlankFamilySegmentActivation();
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -821,7 +890,12 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local call passes 1 as a second argument that the remote call does
+                        // not take, so the two paths do not share a signature here.
+                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).GetFamilySegmentActivation(vFamilyCode,
+                            1);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -866,7 +940,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).GetFamilyOtherDetails();
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -918,7 +994,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).getfamily(tcMainString, tnAngleSelection,
+                            tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();
@@ -970,7 +1049,12 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (owner.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The message comes back by reference from the local logic and as the
+                        // first out parameter from the remote call.
+                        completion.mResult = new BLL.bllFamilyMaster(owner.CurrentUserObj).SetFamilyDetails(vFamilyParam, UserAction,
+                            ref completion.gMessage);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateMasterClient();

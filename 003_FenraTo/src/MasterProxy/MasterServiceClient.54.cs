@@ -21,7 +21,9 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             try {
                 // With TwoTier set, the local business layer is called in-process. Otherwise the
                 // call goes to a service client, which is created fresh for every call.
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                if (TwoTier) {
+                    mResult = new BLL.bllFamilyMaster(CurrentUserObj).getfamilyMasterSearch(tcMainstring);
+                } else {
                     var client = ServiceFactory.CreateMasterClient();
                     mResult = client.getfamilyMasterSearch(tcMainstring);
                 }
@@ -50,7 +52,14 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                if (TwoTier) {
+                    // The local layer returns role buttons as an array through the shared
+                    // RoleButtonArrey field, and they are copied into RoleButton. If the array
+                    // comes back null, the List constructor throws ArgumentNullException, which is
+                    // caught and reported like any other failure.
+                    mResult = new BLL.bllCourierMaster(CurrentUserObj).GetCourierMaster(vRecordnumber, AllRecords, vCourierCode, tcOptionType,  out vCount, out RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                } else {
                     var client = ServiceFactory.CreateMasterClient();
                     // The service proxy puts out parameters first, so the argument order differs
                     // from the BLL call above. Here RoleButton is assigned directly, with no copy.
@@ -81,7 +90,9 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       string mResult = string.Empty;
                                                                       string gMessage = string.Empty;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              mResult = new BLL.bllCourierMaster(CurrentUserObj).SetCourierMaster(vCourierParam, UserAction, out gMessage);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               // On the service path gMessage comes first, because
@@ -112,7 +123,10 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllSubGroupMaster(CurrentUserObj).GetSubfamily(tnAngleselection,
+                        tcMainString, cOutputFileName, NoOfCopies, tcCompnayName, cAction);
+                }
                 else {
                     var client = ServiceFactory.CreateMasterClient();
                     mResult = client.GetSubfamily(tnAngleselection, tcMainString,
@@ -140,7 +154,12 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    // The role buttons go through the shared RoleButtonArrey field before being
+                    // copied into RoleButton, the same as the courier load.
+                    mResult = new BLL.bllSubGroupMaster(CurrentUserObj).GetSubGroupMaster(vRecordnumber, AllRecords, vSubGroupCode, IsLoadCountry, tcOptionType, out vCount, out RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else {
                     var client = ServiceFactory.CreateMasterClient();
                     // Out parameters come first on the proxy. RoleButton is replaced by whatever
@@ -170,7 +189,9 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       string mResult = string.Empty;
                                                                       string gMessage = string.Empty;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              mResult = new BLL.bllSubGroupMaster(CurrentUserObj).SetSubGroupMaster(vSubGroupParam, UserAction, out gMessage);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.SetSubGroupMaster(out gMessage, vSubGroupParam, UserAction);
@@ -202,7 +223,9 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllSubGroupMaster(CurrentUserObj).getSubGroupMasterSearch(tcMainstring);
+                }
                 else {
                     var client = ServiceFactory.CreateMasterClient();
                     mResult = client.getSubGroupMasterSearch(tcMainstring);
@@ -227,7 +250,13 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              // The local path fills the shared RoleButtonArrey
+                                                                              // and then copies it. A null array becomes a
+                                                                              // reported ArgumentNullException.
+                                                                              mResult = new BLL.bllAnalystMaster(CurrentUserObj).GetAnalystMaster(vRecordnumber, AllRecords, vAnalystCode, tcOptionType, out vCount, out RoleButtonArrey);
+                                                                              RoleButton = new List<string>(RoleButtonArrey);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               // The proxy argument order puts vCount and
@@ -259,7 +288,9 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       string mResult = string.Empty;
                                                                       string gMessage = string.Empty;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              mResult = new BLL.bllAnalystMaster(CurrentUserObj).SetAnalystMaster(vAnalystParam, UserAction, out gMessage);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.SetAnalystMaster(out gMessage, vAnalystParam, UserAction);
@@ -288,7 +319,12 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              // Role buttons are copied from the shared array
+                                                                              // field, so a null array fails the call.
+                                                                              mResult = new BLL.bllAnalystMaster(CurrentUserObj).GetScripAnalystMaster(vRecordnumber, AllRecords, vAnalystCode, tcOptionType, out vCount, out RoleButtonArrey);
+                                                                              RoleButton = new List<string>(RoleButtonArrey);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               // This overwrites the shared RoleButton field on the
@@ -321,7 +357,9 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       // string.
                                                                       string mResult = null;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              mResult = new BLL.bllAnalystMaster(CurrentUserObj).SetScripAnalyst(tcOptionType, tcAnalystcode, tcScripcode, tcCalltype, tcBuysell, tnStoploss, tnTargetprice, tdStarttime, tdEndttime);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.SetScripAnalyst(tcOptionType, tcAnalystcode, tcScripcode, tcCalltype, tcBuysell, tnStoploss, tnTargetprice, tdStarttime, tdEndttime);
@@ -353,7 +391,11 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    // On the local path the out format number comes last. On the proxy path it
+                    // comes first.
+                    mResult = new BLL.bllQueryFIIConfDetails(CurrentUserObj).GetQueryFIICheckGet_Details(tcClientCode, tcSegment, tnFormatNumber, tcUserState, out tnNextFormatNo);
+                }
                 else {
                     var client = ServiceFactory.CreateMasterClient();
                     mResult = client.GetQueryFIICheckGet_Details(out tnNextFormatNo, tcClientCode, tcSegment, tnFormatNumber, tcUserState);
@@ -382,7 +424,13 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              // In this BLL signature the out count is the third
+                                                                              // argument, not the last, and role buttons still
+                                                                              // come back through RoleButtonArrey.
+                                                                              mResult = new BLL.bllQueryFIIConfDetails(CurrentUserObj).GetQueryFIIConfMasterView(vRecordnumber, AllRecords, out vCount, SearchRecord, lcOownCode, lcSegment, lnFormatNumber, tcOptionType, out RoleButtonArrey);
+                                                                              RoleButton = new List<string>(RoleButtonArrey);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               // The proxy puts both out parameters first.
@@ -414,7 +462,9 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllQueryFIIConfDetails(CurrentUserObj).GetQueryFIIConfMasterUpdate(vQueryFIIConfParam, filePath, fileName, UserAction);
+                }
                 else {
                     var client = ServiceFactory.CreateMasterClient();
                     mResult = client.GetQueryFIIConfMasterUpdate(vQueryFIIConfParam, filePath, fileName, UserAction);
@@ -442,7 +492,9 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              mResult = new BLL.bllQueryFIIConfDetails(CurrentUserObj).SearchQueryFIIConfMaster(lcSearchstring, lcSubString);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.SearchQueryFIIConfMaster(lcSearchstring, lcSubString);
@@ -470,7 +522,9 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       string mResult = null;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              mResult = new BLL.bllZonalMaster(CurrentUserObj).GetZoneDetails(vZonalParam, UserAction);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.GetZoneDetails(vZonalParam, UserAction);
@@ -498,7 +552,11 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              // The local layer returns no role-button array here,
+                                                                              // so RoleButton is left untouched.
+                                                                              mResult = new BLL.bllZonalMaster(CurrentUserObj).GetZonal(vRecordnumber, AllRecords, tcOptionType, out vCount);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.GetZonal(out vCount, vRecordnumber, AllRecords, tcOptionType);
@@ -528,7 +586,11 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                                                                       Exception _Exception = null;
                                                                       Model.clsZipFile mResult = null;
                                                                       try {
-                                                                          if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                                                                          if (TwoTier) {
+                                                                              // Neither path touches RoleButton, so it keeps
+                                                                              // whatever a previous load left in it.
+                                                                              mResult = new BLL.bllIntroducerMaster(CurrentUserObj).GetIntroducerMaster(vRecordnumber, AllRecords, vCourierCode, tcOptionType, out vCount);
+                                                                          }
                                                                           else {
                                                                               var client = ServiceFactory.CreateMasterClient();
                                                                               mResult = client.GetIntroducerMaster(out vCount, vRecordnumber, AllRecords, vCourierCode, tcOptionType);

@@ -25,7 +25,12 @@ namespace FenraTo.MasterProxy {
                     // TwoTier chooses the path. When true, the business layer runs in this process
                     // as the current user. When false, the request goes through a service channel.
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local layer returns the message through a ref argument. The remote
+                        // contract puts it as the first out parameter, so the two calls list their
+                        // arguments in a different order.
+                        mResult = new BLL.bllIntroducerMaster(client.CurrentUserObj).SetIntroducerMaster(vIntroducerParam, UserAction, ref gMessage);
+                    }
                     else
                     {
                         // A new channel is created for each call and is never shared between work
@@ -58,7 +63,9 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllTeamLeaderMaster(client.CurrentUserObj).GetTeamLeaderMaster(vRecordnumber, AllRecords, vCourierCode, tcOptionType, ref vCount);
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -84,7 +91,9 @@ namespace FenraTo.MasterProxy {
                 string gMessage = string.Empty;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllTeamLeaderMaster(client.CurrentUserObj).SetTeamLeaderMaster(vTeamLeaderMasterParam, UserAction, ref gMessage);
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -109,7 +118,15 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local layer fills the shared RoleButtonArrey field by reference, and
+                        // the next line copies it into RoleButton. Completion handlers only ever
+                        // read RoleButton, so both tiers must end with that field set.
+                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetReferenceMaster(vRecordnumber, AllRecords, vCourierCode, ref vCount, ref client.RoleButtonArrey);
+                        // If the layer throws before this line, RoleButton keeps whatever an
+                        // earlier call left in it, and the completion still passes that value on.
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -139,7 +156,9 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    { 
+                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GenerateStateList(); 
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -163,7 +182,9 @@ namespace FenraTo.MasterProxy {
                 string gMessage = string.Empty;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).SetReferenceMaster(vReferenceMasterParam, UserAction, ref gMessage);
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -188,7 +209,9 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    { 
+                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetOccupation(); 
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -208,7 +231,9 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    { 
+                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetDesignation(); 
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -228,7 +253,9 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    { 
+                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetAddProof(); 
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -248,7 +275,9 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    { 
+                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetFatcaMasters(); 
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -273,7 +302,9 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllRelationshipMaster(client.CurrentUserObj).GetRelationshipMaster(vRecordnumber, AllRecords, vCourierCode, tcOptionType, ref vCount);
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -297,7 +328,9 @@ namespace FenraTo.MasterProxy {
                 string gMessage = string.Empty;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllRelationshipMaster(client.CurrentUserObj).SetRelationshipMaster(vRelationshipMasterParam, UserAction, ref gMessage);
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -323,7 +356,9 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllProductMaster(client.CurrentUserObj).GetFullProductMaster(vRecordnumber, AllRecords, vProductCode, tcOptionType, ref vCount);
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -347,7 +382,9 @@ namespace FenraTo.MasterProxy {
                 string gMessage = string.Empty;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllProductMaster(client.CurrentUserObj).SetProductMaster(vProductParam, UserAction, ref gMessage);
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -371,7 +408,9 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = null;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    { 
+                        mResult = new BLL.bllOrderPassonVariation(client.CurrentUserObj).Remissierorderpasson(); 
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -395,7 +434,9 @@ namespace FenraTo.MasterProxy {
                 string mResult = null;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    { 
+                        mResult = new BLL.bllOrderPassonVariation(client.CurrentUserObj).RemissierOrderUpload(lcFileName, tcmainfilename); 
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -419,7 +460,9 @@ namespace FenraTo.MasterProxy {
                 string mResult = null;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    { 
+                        mResult = new BLL.bllOrderPassonVariation(client.CurrentUserObj).BulkRemiOrdUpload(lcFileName, tcmainfilename); 
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -444,7 +487,9 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllOdinVarMargin(client.CurrentUserObj).OdinMarginDataView(RecordNum, AllRecords, tcOptionType, ref vCount);
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -468,7 +513,9 @@ namespace FenraTo.MasterProxy {
                 string mResult = null;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    { 
+                        mResult = new BLL.bllOdinVarMargin(client.CurrentUserObj).odinMarginSave(Modvarmarginparam, cCalledFor); 
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
@@ -493,7 +540,13 @@ namespace FenraTo.MasterProxy {
                 int vCount = 0;
                 try {
                     if (client.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // This follows the same rule as GetReferenceMasterAsync. The local layer
+                        // fills RoleButtonArrey by reference, and RoleButton is rebuilt from it so
+                        // the completion sees a list.
+                        mResult = new BLL.bllCmsBank(client.CurrentUserObj).GetCMSBank(vRecordnumber, AllRecords, tcOptionName, ref vCount, ref client.RoleButtonArrey);
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();

@@ -19,7 +19,10 @@ namespace FenraTo.MasterProxy {
                     // On the local path the role buttons come back as an array through ref and are
                     // then copied into the list, so both fields stay in step. On the remote path
                     // only the list is written, through out.
-                    if(aqrv.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(aqrv.TwoTier) {
+                        mResult = new BLL.bllCmsBank(aqrv.CurrentUserObj).GetCMSBankExcel(vRecordnumber, tcOptionType, ref aqrv.RoleButtonArrey);
+                        aqrv.RoleButton = new System.Collections.Generic.List<string>(aqrv.RoleButtonArrey);
+                    }
                     else {
                         // A new service client is created for every call, and no state is shared
                         // between calls through this instance.
@@ -72,7 +75,9 @@ namespace FenraTo.MasterProxy {
                 // check Error before trusting it.
                 int vCount = 0;
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllCmsBank(@__this.CurrentUserObj).CMSBankData(vRecordnumber, AllRecords, tcOptionName, ref vCount);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.CMSBank(out vCount, vRecordnumber, AllRecords, tcOptionName);
@@ -112,7 +117,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 string mResult = default(string);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllCmsBank(@__this.CurrentUserObj).DataModifyOperation(mParams, UserAction, tcOptionName);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.ModifyDataOperation(mParams, UserAction, tcOptionName);
@@ -143,7 +150,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllCmsBank(@__this.CurrentUserObj).getBankCodeDetails();
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.getBankCodeDetails();
@@ -178,7 +187,9 @@ namespace FenraTo.MasterProxy {
                 try {
                     // The local path always passes 0 and an empty string to getMasterDetails.
                     // tnClientAngleselection is only used by the remote call.
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllClientInformation(@__this.CurrentUserObj).getMasterDetails(0, "");
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.getMasters(tnClientAngleselection);
@@ -213,7 +224,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 string mResult = default(string);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllCmsBank(@__this.CurrentUserObj).GetCmsBankDetails(vExchParam, UserAction);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.GetCmsBankDetails(vExchParam, UserAction);
@@ -252,7 +265,9 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 int vCount = 0;
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllInstrumentCharges(@__this.CurrentUserObj).GetIntruCharge(vRecordnumber, AllRecords, tcOptionType, ref vCount);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.GetInstruCharge(out vCount, vRecordnumber, AllRecords, tcOptionType);
@@ -288,7 +303,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 string mResult = default(string);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllInstrumentCharges(@__this.CurrentUserObj).SaveInstrumentDetails(modInstruCharge, UserAction);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.SaveInstruCharge(modInstruCharge, UserAction);
@@ -319,7 +336,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllInstrumentCharges(@__this.CurrentUserObj).LoadExchInstru();
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.GetExchInstrAdd();
@@ -352,7 +371,9 @@ namespace FenraTo.MasterProxy {
             public void Run() {
                 System.Exception _Exception = default(System.Exception);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        new BLL.bllClientQuery(@__this.CurrentUserObj).ClientQuerySave(lcFileName);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         channelSelector.ClientQuerySave(lcFileName);
@@ -384,7 +405,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllClientQuery(@__this.CurrentUserObj).getClientQueryDetails(countryname);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.getClientQueryDetails(countryname);
@@ -417,7 +440,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllClientQuery(@__this.CurrentUserObj).getClientQryIndDet(OptName);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.getClientQryIndDet(OptName);
@@ -504,7 +529,13 @@ namespace FenraTo.MasterProxy {
                 mResult = null;
                 System.Collections.Generic.List<string> lstFileList = new System.Collections.Generic.List<string>();
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        dt = new BLL.bllClientQuery(@__this.CurrentUserObj).getQueryDetailstbl(listObj, nchkbranch, tcBranchcode, nchkclientcode, ctxtFromClient, ctxtToClient, cFirmnumber, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcImportclientlist, tnEntireDate, lcStartDate, lcEndDate, Option, ref FileList, tnEntirefamily, tcStartfamilycode, tcEndFamilycode);
+                        // FileList arrives through ref from the business layer. If it comes back
+                        // null, this constructor throws, and the call is reported as failed even
+                        // though dt is already filled.
+                        lstFileList = new System.Collections.Generic.List<string>(FileList);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.getQueryDetails(out lstFileList, listObj, nchkbranch, tcBranchcode, nchkclientcode, ctxtFromClient, ctxtToClient, cFirmnumber, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tcImportclientlist, tnEntireDate, lcStartDate, lcEndDate, Option, tnEntirefamily, tcStartfamilycode, tcEndFamilycode);
@@ -524,7 +555,7 @@ namespace FenraTo.MasterProxy {
                             // The XML path is built from the zip name, e.g. "report.zip" becomes
                             // "report.xml" under the download path. Replace swaps every ".zip" in
                             // the name, not only the extension.
-                            using (System.Xml.XmlReader xmlReader = System.Xml.XmlReader.Create(bllBase.getDownloadPath() + mResult.ZipName.Replace(".zip", ".xml"), xmlSettings)) {
+                            using (System.Xml.XmlReader xmlReader = System.Xml.XmlReader.Create(BLL.bllBase.getDownloadPath() + mResult.ZipName.Replace(".zip", ".xml"), xmlSettings)) {
                                 dt.ReadXml(xmlReader);
                             }
                         }
@@ -559,7 +590,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllClientQuery(@__this.CurrentUserObj).getQueryDetailsTest();
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.getQueryDetailsTest();
@@ -599,7 +632,12 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 int vCount = 0;
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        // If this throws, RoleButton keeps whatever value an earlier call left in
+                        // it, and that value is still sent to the handler.
+                        mResult = new BLL.bllClientdpidmaster(@__this.CurrentUserObj).GetClientDPDetails(vRecordnumber, AllRecords, cclientcode, ref vCount, ref @__this.RoleButtonArrey);
+                        @__this.RoleButton = new System.Collections.Generic.List<string>(@__this.RoleButtonArrey);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.GetClientMastDPID(out vCount, out @__this.RoleButton, vRecordnumber, AllRecords, cclientcode);
@@ -642,7 +680,13 @@ namespace FenraTo.MasterProxy {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 int vCount = 0;
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        // The role buttons are shared with the other wrappers through fields on
+                        // the client. Overlapping calls can overwrite each other's values before
+                        // the dispatcher reports them.
+                        mResult = new BLL.bllClientCommItemModification(@__this.CurrentUserObj).GetClientCommId(vRecordnumber, AllRecords, cclientcode, ref vCount, ref @__this.RoleButtonArrey);
+                        @__this.RoleButton = new System.Collections.Generic.List<string>(@__this.RoleButtonArrey);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.GetClientCommID(out vCount, out @__this.RoleButton, vRecordnumber, AllRecords, cclientcode);
@@ -677,7 +721,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllClientdpidmaster(@__this.CurrentUserObj).GetClientDMaster(dpid);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.GetSplitDPMaster(dpid);
@@ -713,7 +759,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllClientdpidmaster(@__this.CurrentUserObj).getdpSearchMaster(tnAngleselection, lcFilter);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.getdpSearchMaster(tnAngleselection, lcFilter);
@@ -748,7 +796,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 string mResult = default(string);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllClientdpidmaster(@__this.CurrentUserObj).GetdpidDetails(vAddressParam, UserAction);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.GetdpidDetails(vAddressParam, UserAction);
@@ -781,7 +831,9 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = default(System.Exception);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 try {
-                    if(@__this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if(@__this.TwoTier) {
+                        mResult = new BLL.bllClientdpidmaster(@__this.CurrentUserObj).getDematDetails(lcClientcode);
+                    }
                     else {
                         MasterServiceClient channelSelector = ServiceFactory.CreateMasterClient();
                         mResult = channelSelector.DematDetailsCheck(lcClientcode);

@@ -12,7 +12,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCliaddmodification(CurrentUserObj).getSearchMaster(tnAngleselection, lcFilter, tnOptionNo, tcsubstring);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -41,7 +43,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCliaddmodification(CurrentUserObj).GetClientAddress(vRecordnumber, AllRecords, cclientcode, out vCount, out RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -69,7 +74,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCliaddmodification(CurrentUserObj).getstatecitylookup();
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -97,7 +104,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCliaddmodification(CurrentUserObj).GetAddressDetails(vAddressParam, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -126,7 +135,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCliUccDetails(CurrentUserObj).GetUccDetails(vRecordnumber, AllRecords, cclientcode, out vCount, out RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -154,7 +166,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCliUccDetails(CurrentUserObj).GetUccUpdate(vUccParam, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -182,7 +196,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCliUccDetails(CurrentUserObj).GetNomineeUpdate(vNomineeParam, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -210,7 +226,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientGlobalOption(CurrentUserObj).getClientGlobalDetails(OptionName, out RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -238,7 +257,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientGlobalOption(CurrentUserObj).getclientglobalupdate(vGlobalParam, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -267,7 +288,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientMasterBrokerage(CurrentUserObj).GetClientBrokDetails(vRecordnumber, AllRecords, cclientcode, TableName, out vCount, out RoleButtonArrey, brcode, familycode);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -295,7 +319,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientMasterBrokerage(CurrentUserObj).GetBrokeCodeMaster(Tablename);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -323,7 +349,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientMasterBrokerage(CurrentUserObj).GetChargeCodeMaster(Tablename);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -351,7 +379,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientMasterBrokerage(CurrentUserObj).GetBrokUpdate(vUccParam, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -380,7 +410,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllContractSTPSetting(CurrentUserObj).GetContractSTPDetails(vRecordnumber, AllRecords, cclientcode, out vCount, out RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -408,7 +441,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllContractSTPSetting(CurrentUserObj).GetContractStpDetails(vAddressParam);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -437,7 +472,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).GetExchangeMaster(RecordNum, AllRecords, tcOptionType, out vCount, out RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -465,7 +503,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).GetExchangeDetails(vExchParam, UserAction);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -494,7 +534,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).GetEmployeeMaster(RecordNum, AllRecords, tcOptionType, out vCount, out RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -522,7 +565,9 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).SetEmpTargetMaster(vExchParam);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();
@@ -551,7 +596,10 @@ namespace FenraTo.MasterProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllExchangeBooktype(CurrentUserObj).GetExchangeBooktype(RecordNum, AllRecords, tcOptionType, out vCount, out RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         MasterServiceClient svc = ServiceFactory.CreateMasterClient();

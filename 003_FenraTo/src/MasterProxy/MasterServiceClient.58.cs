@@ -33,7 +33,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if(TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllExchangeBooktype BllINfo = new BLL.bllExchangeBooktype(CurrentUserObj);
+                    mResult = BllINfo.GetExchangeBooktypeDetails(vExchParam, UserAction);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -68,7 +71,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllExchangeBooktype BllINfo = new BLL.bllExchangeBooktype(CurrentUserObj);
+                    mResult = BllINfo.GetExchComboDetails();
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -99,7 +105,16 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllAccountGroup BllINfo = new BLL.bllAccountGroup(CurrentUserObj);
+                    // The business layer fills RoleButtonArrey by ref. The list below is then
+                    // built from that array, so the handler gets a List<string> on both paths.
+                    mResult = BllINfo.GetAccountGroupDetail(RecordNum, AllRecords, OptionType, ref vCount, ref RoleButtonArrey, ref AccountGroup);
+                    // If the business layer leaves RoleButtonArrey null, the List constructor
+                    // throws ArgumentNullException. The catch below turns it into the event's
+                    // error, and mResult and vCount keep whatever was already assigned.
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -132,7 +147,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllAccountGroup BllINfo = new BLL.bllAccountGroup(CurrentUserObj);
+                    mResult = BllINfo.GetAccountGroupMaster(vExchParam, UserAction);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -159,7 +177,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllAccountGroup BllINfo = new BLL.bllAccountGroup(CurrentUserObj);
+                    mResult = BllINfo.GetActGroupUpdate(vActGrpParam, UserAction);
+
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -186,7 +208,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllAccountGroup BllINfo = new BLL.bllAccountGroup(CurrentUserObj);
+                    mResult = BllINfo.GetGroupComboDetails();
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -213,7 +238,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllAccountGroup BllINfo = new BLL.bllAccountGroup(CurrentUserObj);
+                    mResult = BllINfo.CheckGroupCodeDetails(ActGroupCode);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -241,7 +269,14 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllGlobalCharges BllINfo = new BLL.bllGlobalCharges(CurrentUserObj);
+                    // As with account groups, the role list comes back in the shared
+                    // RoleButtonArrey and is copied into a new RoleButton list. A null array ends
+                    // up as the event's error.
+                    mResult = BllINfo.GetGlobalChargesDetails(RecordNum, AllRecords, lcClientCode, tcOptionType, ref vCount, ref RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -270,7 +305,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllGlobalCharges BllINfo = new BLL.bllGlobalCharges(CurrentUserObj);
+                    mResult = BllINfo.GetGlobalChargesUpdate(vGlobalParm, UserAction);
+
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -297,7 +336,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllGlobalCharges BllINfo = new BLL.bllGlobalCharges(CurrentUserObj);
+                    mResult = BllINfo.getChargesUpdateGrid(lcClientCode);
+
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -324,7 +367,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllGlobalCharges BllINfo = new BLL.bllGlobalCharges(CurrentUserObj);
+                    mResult = BllINfo.getChargesMasterGrid();
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -354,7 +400,14 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
+                    // tcClientCode is passed by ref and may be rewritten by the lookup. The new
+                    // value is not forwarded to the handler, which gets only mResult, vCount and
+                    // CurrPos.
+                    mResult = BllINfo.getClientMasterInfo(CurrentRecord, ref tcClientCode, ref vCount, ref CurrPos, tcCallingfrom);
+
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -385,7 +438,13 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
+                    // The count is the return value, and the role list comes back through the
+                    // shared array, copied into RoleButton the same way as the detail calls.
+                    mResult = BllINfo.getClientMaxCount(ref RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -420,7 +479,12 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
+                    // The business call takes the codes by ref in the order Termcode, Clientcode,
+                    // Branchcode, CIvrcode, after the client code.
+                    mResult = BllINfo.getIndClientDet(tcClientcode,ref Termcode,ref Clientcode,ref Branchcode,ref CIvrcode);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -449,7 +513,12 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
+                    // The local call is named getClientSearchMaster, while the service call is
+                    // getSearchClient; both feed the same event.
+                    mResult = BllINfo.getClientSearchMaster(lcfilter, SingleClData);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -476,7 +545,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
+                    mResult = BllINfo.getSearchClientDtls(lcfilter, SingleClData);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -503,7 +575,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
+                    mResult = BllINfo.getClientSearchbyClientCode(lcfilter, lcOption);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -530,7 +605,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
+                    mResult = BllINfo.getISINCodebyScripCode(lcfilter);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -557,7 +635,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
+                    mResult = BllINfo.getDirectClCodedet(maincode, directcode);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -584,7 +665,12 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    // Client master lookups go through bllMasterCreation, not bllClientInformation
+                    // like the other client calls.
+                    BLL.bllMasterCreation masCreationInfo = new BLL.bllMasterCreation(CurrentUserObj);
+                    mResult = masCreationInfo.getClientMaster(tcClientCode);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
@@ -613,7 +699,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllMasterCreation masCreationInfo = new BLL.bllMasterCreation(CurrentUserObj);
+                    // The business call takes vCount by ref last; the service takes it out first.
+                    mResult = masCreationInfo.getClientCount(CurrentRecord, AllRecords,ref vCount);
+                }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();

@@ -52,7 +52,7 @@ namespace FenraTo.MasterProxy {
                 // TwoTier chooses between calling the business layer in this process with the
                 // current user object and calling the remote master service.
                 if(this.TwoTier)
-                     { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                     mResult = new BLL.bllfirstholder(CurrentUserObj ).getfirstholder(tcClientCode);
                 else
                 {
                     // A new service client is created for every call; no client is kept on this
@@ -114,7 +114,10 @@ namespace FenraTo.MasterProxy {
                 // Two-tier calls bllSecondHolder directly; otherwise the remote getSecondHolder
                 // operation is used.
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+
+                    mResult = new BLL.bllSecondHolder(CurrentUserObj).getsecondholder(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -163,7 +166,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+
+                    mResult = new BLL.bllThirdHolder(CurrentUserObj).getThirdholder(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -211,7 +217,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+
+                    mResult = new BLL.bllAdditionalInform(CurrentUserObj).getAdditionalInformation(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -258,7 +267,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+
+                    // Two-tier goes through bllKRADetails, with no client filter.
+                    mResult = new BLL.bllKRADetails(CurrentUserObj).getKRALookup();
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -302,7 +315,13 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+
+                    // In two-tier mode this uses bllAdditionalInform.getKRAAdditionalGrid, while
+                    // the remote path calls getAddnlGridLookup. The two names differ, but they
+                    // serve the same event.
+                    mResult = new BLL.bllAdditionalInform(CurrentUserObj).getKRAAdditionalGrid();
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -355,7 +374,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    // The business call gets both the code and the name, in the same order the
+                    // service operation takes them.
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getBackOfficeI(tcClientCode, tcClientName);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -403,7 +426,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    // All bllBackOffice-based lookups build a new business object per call with
+                    // the current user object.
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getBackOfficeII(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -451,7 +478,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getBackOfficeIII(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -499,7 +528,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getBrokerage(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -547,7 +578,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getUserDefineDetailII(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -594,7 +627,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getUserDefine(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -641,7 +676,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getSmsInfo(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -688,7 +725,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getClientStatus(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -736,7 +775,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getBasicDataIV(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -784,7 +825,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getJointHolder(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -827,7 +870,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    // The business method is named getUccDetails, while the service operation is
+                    // getUccMastDetails.
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getUccDetails(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -867,7 +914,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    // The proxy names use GenOpt and the business methods use GenOption, with
+                    // matching numerals.
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getGenOptionI(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -912,7 +963,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getGenOptionII(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -957,7 +1010,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getGenOptionIII(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -1002,7 +1057,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getGenOptionIV(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -1045,7 +1102,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj).getGenOptionV(tcClientCode);
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();
@@ -1091,7 +1150,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (this.TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllBackOffice(CurrentUserObj ).getGenOptionVI( tcClientCode );
+                }
                 else
                 {
                     MasterService client = ServiceFactory.CreateMasterClient();

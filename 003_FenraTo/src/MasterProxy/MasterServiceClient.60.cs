@@ -64,7 +64,9 @@ namespace FenraTo.MasterProxy {
                 // Only an exact true selects the local path. Any other value goes to the remote
                 // service.
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getOtherDetailsMaster();
+                }
                 else
                 {
                     // A new client is created on each call, so no channel state is shared between
@@ -102,7 +104,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).GetFirmBehviour();
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -138,7 +142,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getLabelidentifier();
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -174,7 +180,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getEditRec(RecordNo, out Clientcode);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -208,7 +216,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getDematDetails(lcClientcode, listDpDetails);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -242,7 +252,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getDuplicateDetails(ClientCode, TerminalCode);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -276,7 +288,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getDuplicatePan(PanCardNo);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -310,7 +324,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getDuplicateTerminal(ClientCode, TerminalCode);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -345,7 +361,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getJointHolderDetail(RecordNo, out Clientcode);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -378,7 +396,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getClientCodeTerm(TerminalCode);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -413,7 +433,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getFatcaDetails(RecordNo, out Clientcode, TabOption);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -447,7 +469,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getScanImage(Clientcode);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -480,7 +504,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getCentralKycDetails(RecordNo,Clientcode);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -514,7 +540,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllScanUploadDetails(CurrentUserObj).GetScanUploadMasters(tnAngleSelection,tcMainString);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -550,7 +578,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllScanUploadDetails(CurrentUserObj).getScanUpload(objGetClientListCrietria, UserAction);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -584,7 +614,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllScanUploadDetails(CurrentUserObj).getScanImageUpload(Clientcode,DocumentID);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -618,7 +650,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllScanUploadDetails(CurrentUserObj).GetScanImageDetails(objGetClientListCrietria);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -653,7 +687,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllSubBrokVariation(CurrentUserObj).getSubBrokMasterDetails();
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -687,7 +723,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllSubBrokVariation(CurrentUserObj).getSubBrokFillMaster(Cbranchcode,lcFilter,Criteria);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -721,7 +759,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.bllSubBrokVariation(CurrentUserObj).GetSubBrokVarUpdate(vUccParam, UserAction);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
@@ -755,7 +795,9 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier == true)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    mResult = new BLL.BLLGlobalSettings(CurrentUserObj).GetGlobalSelectionDetails(selectionCriteria);
+                }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();

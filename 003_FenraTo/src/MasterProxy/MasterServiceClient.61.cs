@@ -19,7 +19,12 @@ namespace FenraTo.MasterProxy {
                     // TwoTier chooses the path. When it is true, the business layer runs in this
                     // process under CurrentUserObj. When it is false, a service client is created
                     // for this call and the request goes over WCF.
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        // The local and remote paths must be given the same argument list in the
+                        // same order. The business layer and the service operation are expected to
+                        // return the same result shape, List<clsZipFile>.
+                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).GetMarginDetails(fileName, tcPeriodicity, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tnignoreswprovider);
+                    }
                     else {
                         // A new client comes from ServiceFactory on every call. This proxy is not
                         // reused for the remote hop.
@@ -57,7 +62,9 @@ namespace FenraTo.MasterProxy {
                 string _MarginDetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).InsertMarginDetails(fileName, tcOptionName);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _MarginDetails = serviceClient.InsertMarginDetails(fileName, tcOptionName);
@@ -83,7 +90,9 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _MarginDetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).GetPeriodicity(ctclSoftwareProvider);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _MarginDetails = serviceClient.GetPeriodicity(ctclSoftwareProvider);
@@ -110,7 +119,9 @@ namespace FenraTo.MasterProxy {
                 string _MarginDetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).QuickSave(fileName);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _MarginDetails = serviceClient.QuickSaveMarginDetails(fileName);
@@ -132,7 +143,18 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _RegionalDetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        // Local path: the business layer fills the shared RoleButtonArrey by
+                        // reference, and the next line copies it into RoleButton. The two lines
+                        // must stay in this order so that RoleButton reflects the array this call
+                        // just produced.
+                        _RegionalDetails = new bllRegionalMaster(this.CurrentUserObj).getRegionalDetails(ref this.RoleButtonArrey);
+                        // A fresh list is built on every call, so a list handed to an earlier
+                        // completion handler is not changed by this assignment. If RoleButtonArrey
+                        // comes back null, the List constructor throws, and the exception is
+                        // reported through the Completed event.
+                        this.RoleButton = new List<string>(this.RoleButtonArrey);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         // Remote path: RoleButton is filled through an out argument on the worker
@@ -160,7 +182,14 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _ZonalCode = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        // This is the same shared-field pattern as getRegionalDetailsAsync:
+                        // RoleButtonArrey and RoleButton are instance fields. Overlapping zonal
+                        // and regional calls write to the same two fields, so whichever finishes
+                        // last decides what both callbacks read.
+                        _ZonalCode = new bllRegionalMaster(this.CurrentUserObj).getZonalCode(ref this.RoleButtonArrey);
+                        this.RoleButton = new List<string>(this.RoleButtonArrey);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         // The out argument writes straight into the RoleButton field. It is not
@@ -189,7 +218,9 @@ namespace FenraTo.MasterProxy {
                 string _RegionalMaster = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _RegionalMaster = new bllRegionalMaster(this.CurrentUserObj).ExProcRegionalMast(vGetProcRegionalParam, UserAction);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _RegionalMaster = serviceClient.ExProcRegionalMast(vGetProcRegionalParam, UserAction);
@@ -215,7 +246,9 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _wmsdetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _wmsdetails = new bllWMSDetails(this.CurrentUserObj).get2or3dpdetails(Clientcode, Optiion);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _wmsdetails = serviceClient.get2or3dpdetails(Clientcode, Optiion);
@@ -241,7 +274,9 @@ namespace FenraTo.MasterProxy {
                 string _WMSUpdate = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _WMSUpdate = new bllWMSDetails(this.CurrentUserObj).WMSUpdateData(FileName, Optiion);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _WMSUpdate = serviceClient.WMSUpdateData(FileName, Optiion);
@@ -267,7 +302,9 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _WMSClientlisttable = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _WMSClientlisttable = new bllWMSDetails(this.CurrentUserObj).getClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _WMSClientlisttable = serviceClient.getWMSClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
@@ -293,7 +330,9 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _ClientView = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _ClientView = new BLLDalvezoCMView(this.CurrentUserObj).getClientView();
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _ClientView = serviceClient.getClientView();
@@ -319,7 +358,9 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _ClientView = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _ClientView = new BLLDalvezoCMView(this.CurrentUserObj).getClientDetailView(client);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _ClientView = serviceClient.getClientDetailView(client);
@@ -346,7 +387,9 @@ namespace FenraTo.MasterProxy {
                 List<clsZipFile> _FeFilter = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _FeFilter = new BLLFrontEndPreference(this.CurrentUserObj).getPreferenceData(fileName, oFEFilter, applyForAllClient);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _FeFilter = serviceClient.getPreferenceData(oFEFilter, fileName, applyForAllClient);
@@ -372,7 +415,9 @@ namespace FenraTo.MasterProxy {
                 string _PreferenceDetails = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _PreferenceDetails = new BLLFrontEndPreference(this.CurrentUserObj).InsertPreferenceDetails(fileName);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _PreferenceDetails = serviceClient.InsertPreferenceDetails(fileName);
@@ -398,7 +443,9 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _InstrumentData = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _InstrumentData = new BLLFrontEndPreference(this.CurrentUserObj).getInstrumentData();
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _InstrumentData = serviceClient.getInstrumentData();
@@ -424,7 +471,9 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _FFRenbevex = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _FFRenbevex = new bllRenbevexFrontendpref(this.CurrentUserObj).getrelifrontendprf(tcPeriodicity, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tnTemplateselection);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _FFRenbevex = serviceClient.GetRelifrontendpref(tcPeriodicity, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tnTemplateselection);
@@ -450,7 +499,9 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _FFRenbevex = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _FFRenbevex = new bllRenbevexFrontendpref(this.CurrentUserObj).getExchRule(tnctclsoftware, lcOption);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _FFRenbevex = serviceClient.getExchRule(tnctclsoftware, lcOption);
@@ -477,7 +528,9 @@ namespace FenraTo.MasterProxy {
                 string _Updatefrontndpref = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _Updatefrontndpref = new bllRenbevexFrontendpref(this.CurrentUserObj).UpdateFrontendpre(tcFilename);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _Updatefrontndpref = serviceClient.Updatefrontndpref(tcFilename);
@@ -504,7 +557,9 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _Exportedcl = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _Exportedcl = new bllRenbevexFrontendpref(this.CurrentUserObj).GetExportedClforFrontendPref(tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tcComFirmnumber, tcPeriodicityfilter, tcVersionControl, tnTemplateselection);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _Exportedcl = serviceClient.ExportFrontendpref(tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tcComFirmnumber, tcPeriodicityfilter, tcVersionControl, tnTemplateselection);
@@ -531,7 +586,9 @@ namespace FenraTo.MasterProxy {
                 clsZipFile _Scripexbooktype = null;
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        _Scripexbooktype = new bllCompBookTyp(this.CurrentUserObj).getScripexbooktype(tcScripcode);
+                    }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
                         _Scripexbooktype = serviceClient.getScripexbooktype(tcScripcode);

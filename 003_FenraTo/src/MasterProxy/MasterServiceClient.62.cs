@@ -16,7 +16,10 @@ namespace FenraTo.MasterProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    BLL.bllCompBookTyp lobjCompBookTyp = new BLL.bllCompBookTyp(CurrentUserObj);
+                    mResult = lobjCompBookTyp.getScripexbooktype(tcCode, tnMarket, tcScripcode);
+                }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.getScripexbooktype(tcCode, tnMarket, tcScripcode);
@@ -48,7 +51,11 @@ namespace FenraTo.MasterProxy {
             int vCount = 0;
 
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    BLL.bllCompBookTyp lobjCompBookTyp = new BLL.bllCompBookTyp(CurrentUserObj);
+                    mResult = lobjCompBookTyp.getScripCodedetails(vRecordnumber, AllRecords, tcOptionType, out vCount,out RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.getScripCodedetails(out vCount,out RoleButton, vRecordnumber, AllRecords, tcOptionType);
@@ -78,7 +85,10 @@ namespace FenraTo.MasterProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    BLL.bllCompBookTyp lobjCompBookTyp = new BLL.bllCompBookTyp(CurrentUserObj);
+                    mResult = lobjCompBookTyp.ScripSearch(tcmainstring);
+                }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.ScripSearch(tcmainstring);
@@ -105,7 +115,10 @@ namespace FenraTo.MasterProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    BLL.bllCompBookTyp lobjCompBookTyp = new BLL.bllCompBookTyp(CurrentUserObj);
+                    mResult = lobjCompBookTyp.Scripexbooktypeadd(tcScripcode, tcScripxmlfile);
+                }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.Scripexbooktypeadd(tcScripcode, tcScripxmlfile);
@@ -134,7 +147,11 @@ namespace FenraTo.MasterProxy {
             Exception _Exception = null;
 
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    BLL.bllReciptExsiting lobjReciptExsiting = new BLL.bllReciptExsiting(CurrentUserObj);
+                    mResult = lobjReciptExsiting.getReciptExsitingDetails(out RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.getReciptExsitingDetails(out RoleButton);
@@ -160,7 +177,10 @@ namespace FenraTo.MasterProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    BLL.bllReciptExsiting lobjReciptExsiting = new BLL.bllReciptExsiting(CurrentUserObj);
+                    mResult = lobjReciptExsiting.InsertUpdateReceipt(tcCode, tcDesc, tnreprocess, tnhoreprocess, UserAction);
+                }
                 else {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
                     mResult = Proxymaster.InsertUpdateReceipt(tcCode, tcDesc, tnreprocess, tnhoreprocess, UserAction);
@@ -190,7 +210,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllBeneficiaryIDMap lobjbllBeneficiaryIDMap = new BLL.bllBeneficiaryIDMap(CurrentUserObj);
+                    mResult = lobjbllBeneficiaryIDMap.getExchangesBranch();
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -223,7 +246,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllBeneficiaryIDMap lobjbllBenf = new BLL.bllBeneficiaryIDMap(CurrentUserObj);
+                    mResult = lobjbllBenf.SetBeneFiciaryIDMap(ExchangeCode, BranchCode, DPID, DPCODE);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -257,7 +283,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllPOAIDMaster lobjPOAidMaster = new BLL.bllPOAIDMaster(CurrentUserObj);
+                    mResult = lobjPOAidMaster.GetPOAIdMaster(RecordNum, AllRecords, tcOptionType, out vCount,out RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -285,7 +315,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllPOAIDMaster lobjPOAidMaster = new BLL.bllPOAIDMaster(CurrentUserObj);
+                    mResult = lobjPOAidMaster.getPOAIdDosFile(tcOutputFileName, tcAction, tnNoOfCopies, tcCompnayName);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -317,7 +350,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllPOAIDMaster lobjPOAidMaster = new BLL.bllPOAIDMaster(CurrentUserObj);
+                    mResult = lobjPOAidMaster.GetPOAIDDetails(vPOAIdParam, UserAction, OptionType);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -349,7 +385,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllNarrationMaster lobjchqbouncemaster = new BLL.bllNarrationMaster(CurrentUserObj);
+                    mResult = lobjchqbouncemaster.getChqbouncemaster(out RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -383,7 +423,14 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllRequestProcessMaster lobjRequestprocMas = new BLL.bllRequestProcessMaster(CurrentUserObj);
+                    Roleext = lobjRequestprocMas.RoleCheck(out RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                    results = new List<string>(Roleext);
+                   
+                    
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -417,7 +464,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllRequestProcessMaster lobjRequestprocMas = new BLL.bllRequestProcessMaster(CurrentUserObj);
+                    mResult = lobjRequestprocMas.GetData();
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -448,7 +498,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllRequestProcessMaster lobjRequestprocMas = new BLL.bllRequestProcessMaster(CurrentUserObj);
+                    mResult = lobjRequestprocMas.InsertRequestprocMas(_lstobj, tcFirmNumber, useraction);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -480,7 +533,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
+                    mResult = lobjCodeChange.InsertCodeChange(FileName, optionName);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -511,7 +567,12 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllCodeChange lbllcodechange = new BLL.bllCodeChange(CurrentUserObj);
+                    Roleext = lbllcodechange.RoleCheck(out RoleButtonArrey, OptionName);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                    results = new List<string>(Roleext);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -544,7 +605,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
+                    mResult = lobjCodeChange.GetDetailsfromtblbrchreq(ldStartDate, ldEndDate, OptionName);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -578,7 +642,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
+                    mResult = lobjCodeChange.GetDetailsfromImport(OptionName, lstClientcode);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -610,7 +677,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
+                    mResult = lobjCodeChange.getScripCode(tcSubString);
+
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -642,7 +713,11 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
+                    mResult = lobjCodeChange.CheckActiveBranch(lcBranchCode);
+
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
@@ -676,7 +751,10 @@ namespace FenraTo.MasterProxy {
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLL.bllCodeChange lobjCodeChange = new BLL.bllCodeChange(CurrentUserObj);
+                    mResult = lobjCodeChange.SearchAccountTable(lcSearchstring, lcSubString);
+                }
                 else
                 {
                     MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();

@@ -16,7 +16,10 @@ namespace FenraTo.MasterProxy {
                 // Both paths must return the same type, because the completion arguments wrap
                 // whichever one ran.
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.bllCodeChange(CurrentUserObj);
+                        retd = objComservice.SearchAccount();
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.SearchAccountTable();
@@ -48,7 +51,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objCodeChange = new BLL.bllCodeChange(CurrentUserObj);
+                        retd = objCodeChange.FillBranchLookup();
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.FillBranchLookup();
@@ -74,7 +80,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var ObjPositionLimit = new BLL.bllPositionLimit(CurrentUserObj);
+                        retd = ObjPositionLimit.GetExchange();
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getExchange();
@@ -100,7 +109,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var ObjPositionLimit = new BLL.bllPositionLimit(CurrentUserObj);
+                        retd = ObjPositionLimit.GetPositionLimitlst(ldExchange, ldExpirydate);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getPosLimit(ldExchange, ldExpirydate);
@@ -126,7 +138,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 string retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objPositionLimit = new BLL.bllPositionLimit(CurrentUserObj);
+                        retd = objPositionLimit.UpdatePosLimit(tcFileName, tdTrandate);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.UpdatePosLimit(tcFileName, tdTrandate);
@@ -152,7 +167,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objectbllSegmentClosure = new BLL.bllSegmentClosure(CurrentUserObj);
+                        retd = objectbllSegmentClosure.GetClientListTable(startDate, endDate);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getClientClosingList(startDate, endDate);
@@ -177,7 +195,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objectbllSegmentClosure = new BLL.bllSegmentClosure(CurrentUserObj);
+                        retd = objectbllSegmentClosure.getSegmentClosureDocument();
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getSegmentClosureDocument();
@@ -202,7 +223,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objbllMastDetSynchronization = new BLL.bllMastDetSynchronization(CurrentUserObj);
+                        retd = objbllMastDetSynchronization.getFirm();
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getFirm();
@@ -229,7 +253,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.modMastDetSynch retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.bllMastDetSynchronization(CurrentUserObj);
+                        retd = objComservice.GetSynchDetails(tcCompFilter, tcncliadddet, tcncliuccdet, tcncliemaildet, tcncliuserdeffield, tcnclicontropt, tcncliremissierdet);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetSynchDetails(tcCompFilter, tcncliadddet, tcncliuccdet, tcncliemaildet, tcncliuserdeffield, tcnclicontropt, tcncliremissierdet);
@@ -254,7 +281,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
+                        retd = objComservice.GetTurnBrokClilist(tcMainList);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetTurnBrokClilist(tcMainList);
@@ -281,7 +311,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 string retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objBLLMastChangeHistory = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
+                        retd = objBLLMastChangeHistory.InsertData(tcClientcode, dtStartDate, UserAction);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.InsertData(tcClientcode, dtStartDate, UserAction);
@@ -307,7 +340,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 string retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objBLLMastChangeHistory = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
+                        retd = objBLLMastChangeHistory.DeleteData(tcClientcode);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.DeleteData(tcClientcode);
@@ -332,7 +368,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
+                        retd = objComservice.GetJournalDetail(tcOptionType);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetJournalDetail(tcOptionType);
@@ -358,7 +397,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 string retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objBLLMastChangeHistory = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
+                        retd = objBLLMastChangeHistory.CheckClientMaster(tcClientcode);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.CheckClientMaster(tcClientcode);
@@ -387,7 +429,21 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 System.Collections.Generic.List<string> retd = new System.Collections.Generic.List<string>();
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.bllTurnOverBrokStartDt(CurrentUserObj);
+                        // RoleButtonArrey is passed by ref and RoleButton is filled by out. Both
+                        // are instance members, not locals, so the result survives on the client
+                        // after the call. A later call on the same instance overwrites it.
+                        arString = objComservice.RoleCheck(ref RoleButtonArrey);
+                        // A null return from RoleCheck throws in the List constructor. That
+                        // exception is caught below, and retd stays the empty list.
+                        var finalretString = new System.Collections.Generic.List<string>(arString);
+                        retd = finalretString;
+                        // This runs after retd is assigned. If RoleButtonArrey is null here, the
+                        // handler gets the filled retd together with an Error, and RoleButton
+                        // keeps its earlier value.
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
 
@@ -418,7 +474,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.bllBrokTypeChange(CurrentUserObj);
+                        retd = objComservice.BrokTypeClientlist(tcFilter);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.BrokTypeClientlist(tcFilter);
@@ -444,7 +503,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.bllBrokTypeChange(CurrentUserObj);
+                        retd = objComservice.GetExchangeList(DirFileType);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetExchangeList(DirFileType);
@@ -469,7 +531,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.bllBrokTypeChange(CurrentUserObj);
+                        retd = objComservice.GetBrokTypeData(OptName);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetBrokTypeData(OptName);
@@ -495,7 +560,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.bllBrokTypeChange(CurrentUserObj);
+                        retd = objComservice.GetBrokCode();
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetBrokeTypeBrokCode();
@@ -521,7 +589,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objBLLMastChangeHistory = new BLL.bllBrokTypeChange(CurrentUserObj);
+                        retd = objBLLMastChangeHistory.InsertBrokTypeData(tcfilename, flag, OptionName);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.InsertBrokTypeData(tcfilename, flag, OptionName);
@@ -547,7 +618,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 string retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objBLLMastChangeHistory = new BLL.bllBrokTypeChange(CurrentUserObj);
+                        retd = objBLLMastChangeHistory.ClientCodeExist(tcClientCode);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.ClientCodeExist(tcClientCode);
@@ -572,7 +646,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.bllBrokTypeChange(CurrentUserObj);
+                        retd = objComservice.GetClientNamelist(tcFilename);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.GetClientNamelist(tcFilename);
@@ -597,7 +674,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objBLLStateWiseStamp = new BLL.BLLStateWiseStamp(CurrentUserObj);
+                        retd = objBLLStateWiseStamp.getStatelookup();
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getStatelookup();
@@ -623,7 +703,10 @@ namespace FenraTo.MasterProxy {
                 System.Exception error = null;
                 Model.clsZipFile retd = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        var objComservice = new BLL.BLLStateWiseStamp(CurrentUserObj);
+                        retd = objComservice.getcommodityDet(tcExch, tcState, tcSearchCode);
+                    }
                     else {
                         client = ServiceFactory.CreateMasterClient();
                         retd = client.getcommodityDet(tcExch, tcState, tcSearchCode);

@@ -80,7 +80,12 @@ namespace FenraTo.MasterProxy
                 // remote master service. Both paths must return the same shape so handlers work in
                 // either mode.
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    // A new business object is built per call with CurrentUserObj, so it picks up
+                    // the current user at call time.
+                    BLLStateWiseStamp objTaxMaster = new BLLStateWiseStamp(CurrentUserObj);
+                    _Result = objTaxMaster.getDisplayJvInvoicenumber(tcState, tcFromDate, tcToDate);
+                }
                 else
                 {
                     // Each remote call gets its own client from ServiceFactory rather than reusing
@@ -123,7 +128,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLLStateWiseStamp objTaxMaster = new BLLStateWiseStamp(CurrentUserObj);
+                    _Result = objTaxMaster.getGenerateJvInvoicenumber(tcState, tcFromDate, tcToDate);
+                }
                 else
                 {
                     MasterServiceClient objBLLStateWiseStamp = ServiceFactory.CreateMasterClient();
@@ -167,7 +175,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLLStateWiseStamp objStateWiseStamp = new BLLStateWiseStamp(CurrentUserObj);
+                    _Result = objStateWiseStamp.InsertUpdateComDet(lstDetails);
+                }
                 else
                 {
                     MasterServiceClient objStateWiseStamp = ServiceFactory.CreateMasterClient();
@@ -207,7 +218,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLLStateWiseStamp objStateWiseStamp = new BLLStateWiseStamp(CurrentUserObj);
+                    _Result = objStateWiseStamp.getStateWiseStamp(ExchCode, Clientcode);
+                }
                 else
                 {
                     MasterServiceClient objStateWiseStamp = ServiceFactory.CreateMasterClient();
@@ -248,7 +262,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLLStateWiseStamp objStateWiseStamp = new BLLStateWiseStamp(CurrentUserObj);
+                    _Result = objStateWiseStamp.SetStateWiseStamp(lstState, ExchCode, lClientDet);
+                }
                 else
                 {
                     MasterServiceClient objStateWiseStamp = ServiceFactory.CreateMasterClient();
@@ -292,7 +309,16 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLLBranchGrpMaster objBranchGrp = new BLLBranchGrpMaster(CurrentUserObj);
+                    // In two-tier mode the role buttons come back by ref into the shared
+                    // RoleButtonArrey member and are then copied into RoleButton. If the array
+                    // comes back null, the List constructor throws, and that failure is reported
+                    // through Error.
+                    res = objBranchGrp.getBranchGrpMaster(OptionName, ref RoleButtonArrey, ref lcResult);
+
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -341,7 +367,11 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLLBranchGrpMaster objBranchGrp = new BLLBranchGrpMaster(CurrentUserObj);
+                    _Result = objBranchGrp.InsertBrGroup(tcCtclBrCode, tcAdminGrpCode, OptionName, tcAction);
+
+                }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -379,7 +409,11 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLLBranchGrpMaster objBranchGrp = new BLLBranchGrpMaster(CurrentUserObj);
+                    _Result = objBranchGrp.DelBranchGrp(tcCtclBrCode, OptionName);
+
+                }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -416,7 +450,11 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLLCTCLIPMaster objBranchGrp = new BLLCTCLIPMaster(CurrentUserObj);
+                    _Result = objBranchGrp.getCTCLIPMaster(tcOptionName);
+
+                }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -456,7 +494,11 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    BLLCTCLIPMaster objBranchGrp = new BLLCTCLIPMaster(CurrentUserObj);
+                    _Result = objBranchGrp.SaveCTCLIPMast(tcOptionName, tcAction, tcIpAddr, tcBranchCode);
+
+                }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -493,7 +535,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllCategoryMaster objTaxMaster = new bllCategoryMaster(CurrentUserObj);
+                    _Result = objTaxMaster.InsertUpdateAppPerson(Noptionprovider, Cregionhead, Crmchead, Cceohead, Cstockhead, UserAction);
+                }
                 else
                 {
                     MasterServiceClient objTaxMaster = ServiceFactory.CreateMasterClient();
@@ -534,7 +579,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllCategoryMaster objRet = new bllCategoryMaster(CurrentUserObj);
+                    _Result = objRet.InsertUpdateChqRetMaster(returncode, statusI, statusII, statusIII, Finalstatus, DefaultStatus, UserAction);
+                }
                 else
                 {
                     MasterServiceClient objRet = ServiceFactory.CreateMasterClient();
@@ -571,7 +619,13 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllInstrumentMaster objChqBox = new bllInstrumentMaster(CurrentUserObj);
+                    // As with the branch groups, the ref array is copied into RoleButton, and a
+                    // null array surfaces as an error through Error.
+                    _Result = objChqBox.getChequeBounceBoxMaster(ref RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else
                 {
                     MasterServiceClient objChqBox = ServiceFactory.CreateMasterClient();
@@ -613,7 +667,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllInstrumentMaster objChqBox = new bllInstrumentMaster(CurrentUserObj);
+                    _Result = objChqBox.InsertUpdateChqBox(cboxseries, nboxfull, ntotalentriesallowed, UserAction);
+                }
                 else
                 {
                     MasterServiceClient objChqBox = ServiceFactory.CreateMasterClient();
@@ -656,7 +713,14 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllPOAIDMaster objSubProduct = new bllPOAIDMaster(CurrentUserObj);
+                    // The business-layer method here is GetSubProductMaster with a capital G, and
+                    // its ref arguments follow the inputs. The remote method puts its out
+                    // parameters first.
+                    _Result = objSubProduct.GetSubProductMaster(RecordNum, AllRecords, tcOptionType, ref vCount, ref RoleButtonArrey);
+                    RoleButton = new List<string>(RoleButtonArrey);
+                }
                 else
                 {
                     MasterServiceClient objSubProduct = ServiceFactory.CreateMasterClient();
@@ -701,7 +765,11 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllPOAIDMaster objSubProduct = new bllPOAIDMaster(CurrentUserObj);
+                    _Result = objSubProduct.GetSubProductDetails(vSubProductParam, UserAction);
+
+                }
                 else
                 {
                     MasterServiceClient objSubProduct = ServiceFactory.CreateMasterClient();
@@ -743,7 +811,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllCompBookTyp objComGroup = new bllCompBookTyp(CurrentUserObj);
+                    _Result = objComGroup.getCouriermaster(tcOrdercriteria, tcMainstring);
+                }
                 else
                 {
                     MasterServiceClient objComGroup = ServiceFactory.CreateMasterClient();
@@ -781,7 +852,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllCompBookTyp objComGroup = new bllCompBookTyp(CurrentUserObj);
+                    _Result = objComGroup.getCourierGridDetails(tcCourierCode, tdCourierdate); ;
+                }
                 else
                 {
                     MasterServiceClient objComGroup = ServiceFactory.CreateMasterClient();
@@ -820,7 +894,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllCompBookTyp objComGroup = new bllCompBookTyp(CurrentUserObj);
+                    _Result = objComGroup.InsertUpCorierDispatch(CourierFile);
+                }
                 else
                 {
                     MasterServiceClient objComGroup = ServiceFactory.CreateMasterClient();
@@ -860,7 +937,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllSpanPickupMaster objBranchGrp = new bllSpanPickupMaster(CurrentUserObj);
+                    _Result = objBranchGrp.getSpanPickUpDetails();
+                }
                 else
                 {
                     MasterServiceClient objBranchGrp = ServiceFactory.CreateMasterClient();
@@ -899,7 +979,10 @@ namespace FenraTo.MasterProxy
             try
             {
                 if (TwoTier)
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    bllSpanPickupMaster objSpanPickup = new bllSpanPickupMaster(CurrentUserObj);
+                    _Result = objSpanPickup.ChargeCodeSearch(tcmainstring);
+                }
                 else
                 {
                     MasterServiceClient objSpanPickup = ServiceFactory.CreateMasterClient();

@@ -67,7 +67,11 @@ namespace FenraTo.MasterProxy {
                 try {
                     // When TwoTier is set, the business layer runs in this process under the
                     // current user. Otherwise the same operation goes to the remote service.
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // This path passes a null record number and true for all records, while
+                        // the remote path passes the caller's vRecordnumber and AllRecords.
+                        result.mResult = new BLL.bllSpanPickupMaster(client.CurrentUserObj).SpanPickupExcel(default(System.Nullable<int>), true, ref result.vCount);
+                    }
                     else {
                         // A new service client is obtained for every request; no channel is kept
                         // on this object between calls.
@@ -124,7 +128,11 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The list is passed as is. Whatever the business layer or service does to
+                        // it is visible to the caller, who still holds the same reference.
+                        result.mResult = new BLL.bllSpanPickupMaster(client.CurrentUserObj).ModifySpanData(_lstSpanData, UserOperation, oldChargCode);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.ModifySpanData(_lstSpanData, UserOperation, oldChargCode);
@@ -175,7 +183,11 @@ namespace FenraTo.MasterProxy {
                 // 0.
                 result.vCount = 0;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The local layer returns the count through ref and the service returns it
+                        // through out. Both land in the same Completion field.
+                        result.mResult = new BLL.bllSpanPickupMaster(client.CurrentUserObj).SpanPickupData(vRecordnumber, AllRecords, ref result.vCount);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.SpanPickup(out result.vCount, vRecordnumber, AllRecords);
@@ -222,7 +234,15 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The local layer fills the client's RoleButtonArrey by ref. The list
+                        // below is then built from it.
+                        result.mResult = new BLL.bllSpanPickupMaster(client.CurrentUserObj).getSpanPickup(tcChargeCode, ref client.RoleButtonArrey);
+                        // The List constructor throws ArgumentNullException when the array is
+                        // null. The catch below turns that into the reported exception, with
+                        // mResult already set.
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         // On the remote path the service's out value is written straight into the
@@ -278,7 +298,15 @@ namespace FenraTo.MasterProxy {
                 result.mResult = null;
                 result.vCount = 0;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // Both the count and the role button array come back by ref from the local
+                        // layer in a single call.
+                        result.mResult = new BLL.bllDpMaster(client.CurrentUserObj).GetBrokerDetails(vRecordnumber, AllRecords, tcOptionType, ref result.vCount, ref client.RoleButtonArrey);
+                        // This copies the array, so later changes to RoleButtonArrey do not alter
+                        // the list the handler receives. A null array throws here and is reported
+                        // as the exception.
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         // The out arguments come first in the service signature, ahead of the
@@ -323,7 +351,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllDpMaster(client.CurrentUserObj).GetBrokerAccCriteria(searchCriteria);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getBrokerAccCriteria(searchCriteria);
@@ -374,7 +404,12 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The five arguments are passed unchanged, in the same order on both
+                        // paths. Reordering them on one path only would send the values into the
+                        // wrong parameters.
+                        result.mResult = new BLL.bllDpMaster(client.CurrentUserObj).getBrokerDetails(tcMainString, tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getBrokerDetails(tcMainString, tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction);
@@ -419,7 +454,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllDpMaster(client.CurrentUserObj).UpdateBrokerMaster(vDpMaster, useraction);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.UpdateBrokerMaster(vDpMaster, useraction);
@@ -462,7 +499,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllScripSpecificValuation(client.CurrentUserObj).getScripvaluation(param);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getScripvaluation(param);
@@ -505,7 +544,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllScripSpecificValuation(client.CurrentUserObj).Saveclientscripval(listScrip);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.Saveclientscripval(listScrip);
@@ -548,7 +589,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllScripSpecificValuation(client.CurrentUserObj).ImportScripFile(fileName);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.ImportScripFile(fileName);
@@ -591,7 +634,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).getClientBrokDetails(param);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getClientBrokDetails(param);
@@ -635,7 +680,12 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // This path fills RoleButtonArrey but then sets RoleButton to a new empty
+                        // list. On the local path the handler therefore receives no role buttons.
+                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).getproductCode(tcOptionType, ref client.RoleButtonArrey);
+                        client.RoleButton = new System.Collections.Generic.List<string>();
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         // On the remote path RoleButton takes whatever the service returns.
@@ -676,7 +726,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).getBrokCode();
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getBrokCode();
@@ -717,7 +769,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).getExtraChargesCode();
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getExtraChargesCode();
@@ -760,7 +814,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).SaveBrokVariatn(fileName);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.SaveBrokVariatn(fileName);
@@ -803,7 +859,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).SaveExtraVariatn(fileName);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.SaveExtraVariatn(fileName);
@@ -845,7 +903,12 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllInstrumentMaster(client.CurrentUserObj).getHSNDetails(ref client.RoleButtonArrey);
+                        // As with the other role button reads, a null array throws in the List
+                        // constructor and the catch reports it.
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.getHSNDetails(out client.RoleButton);
@@ -900,7 +963,12 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The codes and percentages are passed as double, in this fixed order, on
+                        // both paths. Swapping two of the percentages still compiles but stores
+                        // them under the wrong tax.
+                        result.mResult = new BLL.bllInstrumentMaster(client.CurrentUserObj).InsertHSNDetails(nHSNCode, nSACCode, nCGSTPercent, nSGSTPercent, nIGSTPercent, nUGSTPercent, UserAction);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.InsertHSNDetails(nHSNCode, nSACCode, nCGSTPercent, nSGSTPercent, nIGSTPercent, nUGSTPercent, UserAction);
@@ -948,7 +1016,12 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // lnRecNo is a double even though it is a record number. Only whole values
+                        // address a record unambiguously.
+                        result.mResult = new BLL.bllSpanShortfallMasterDetails(client.CurrentUserObj).GetDetail(tcChargeCode, lnRecNo, tcCalledFor, ref client.RoleButtonArrey);
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.GetDetail(tcChargeCode, lnRecNo, tcCalledFor, out client.RoleButton);
@@ -993,7 +1066,9 @@ namespace FenraTo.MasterProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        result.mResult = new BLL.bllSpanShortfallMasterDetails(client.CurrentUserObj).SetSpanshortper(_List, tcUseraction);
+                    }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
                         result.mResult = ins.SetSpanshortper(_List, tcUseraction);

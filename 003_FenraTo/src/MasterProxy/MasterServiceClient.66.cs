@@ -17,7 +17,9 @@ namespace FenraTo.MasterProxy {
                 try {
                     // TwoTier selects in-process business logic against the database; otherwise
                     // the call goes through a freshly created service client.
-                    if (asbw.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (asbw.TwoTier) {
+                        outcome.mResult = new BLL.bllSpanShortfallMasterDetails(asbw.CurrentUserObj).Chargecodedet(tcChargeCode);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.Chargecodedet(tcChargeCode);
                     }
@@ -64,7 +66,16 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        // The business layer fills RoleButtonArrey by ref, and RoleButton is
+                        // rebuilt from it, so both paths leave RoleButton holding the latest role
+                        // buttons.
+                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).getTerm(tcterminalcode, lnRecNo, tcCalledFor, ref Client.RoleButtonArrey, tcoptname);
+                        // This copy runs only if getTerm returns normally. After an exception
+                        // RoleButton keeps the value from an earlier call, and Raise still passes
+                        // that stale list to the handler.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         // The remote path writes the out value straight into Client.RoleButton.
                         // Calls on other threads that write the same field can overwrite each
@@ -113,7 +124,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).setTerm(o, tcUseraction, tcoptname, splitmodify, _LoginMessageMaster);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.setTerm(o, tcUseraction, tcoptname, splitmodify, _LoginMessageMaster);
                     }
@@ -148,7 +161,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllClientInformation(Client.CurrentUserObj).getUserdefinedModirec(tcClientCode);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getUserdefinedModirec(tcClientCode);
                     }
@@ -184,7 +199,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllClientInformation(Client.CurrentUserObj).UpdateCluserdefined(tcClientCode, muserdefined);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.UpdateCluserdefined(tcClientCode, muserdefined);
                     }
@@ -221,7 +238,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllmutualfundSM(Client.CurrentUserObj).getMFscripexchange(vmutualfsm);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getMFscripexchange(vmutualfsm);
                     }
@@ -259,7 +278,12 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        // RoleButtonArrey is passed by ref and then copied into RoleButton; an
+                        // exception skips the copy, leaving the old list in place.
+                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).insertfilefetch(lnRecNo, tcCalledfor, ref Client.RoleButtonArrey, CurrCRUDState);
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         // The remote out parameter writes Client.RoleButton directly, the same
                         // shared field used by the terminal and state-account lookups.
@@ -298,7 +322,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).insertfiledirect(filedirec, UserAction);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.insertfiledirect(filedirec, UserAction);
                     }
@@ -333,7 +359,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllHirerchymaster(Client.CurrentUserObj).GetStateGstAccDet(tcMainstring);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.GetStateGstAccDet(tcMainstring);
                     }
@@ -368,7 +396,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllHirerchymaster(Client.CurrentUserObj).SaveStateGstAcc(param);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.SaveStateGstAcc(param);
                     }
@@ -410,7 +440,12 @@ namespace FenraTo.MasterProxy {
                 // exception.
                 outcome.vCount = 0;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        // The local path takes vCount and the role array by ref, and the copy into
+                        // RoleButton follows only on success.
+                        outcome.mResult = new BLL.bllHirerchymaster(Client.CurrentUserObj).GetStateAccDetails(RecordNum, AllRecords, tcOptionType, tcOptionName, ref outcome.vCount, ref Client.RoleButtonArrey);
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         // The remote signature puts the two out parameters first, unlike the local
                         // one, so argument order differs between the two paths.
@@ -454,7 +489,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllBusinessIntel(Client.CurrentUserObj).getUnMarkPledgeStock(tcPledgeCode, tcScripCode, tcincludemarginacc, tcclearbalance);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getUnMarkPledgeStock(tcPledgeCode, tcScripCode, tcincludemarginacc, tcclearbalance);
                     }
@@ -489,7 +526,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllBusinessIntel(Client.CurrentUserObj).SaveUnMarkPledgeStock(lstUnMkPledgeStk);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.SaveUnMarkPledgeStock(lstUnMkPledgeStk);
                     }
@@ -527,7 +566,11 @@ namespace FenraTo.MasterProxy {
                 outcome.mResult = null;
                 outcome.Count = 0;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        // Combo is passed as given to both paths; Count comes back by ref locally
+                        // and by out remotely.
+                        outcome.mResult = new BLL.bllPoacategory(Client.CurrentUserObj).getContentBranchFamily(vRecordnumber, AllRecords, Combo, ref outcome.Count);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getContentBranchFamily(vRecordnumber, AllRecords, Combo, out outcome.Count);
                     }
@@ -567,7 +610,9 @@ namespace FenraTo.MasterProxy {
                 // and not a stale one.
                 outcome.RoleButton = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).getrmscatlookup(rmscat, ref outcome.RoleButton);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getrmscatlookup(rmscat, out outcome.RoleButton);
                     }
@@ -605,7 +650,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).setrmscatlookup(rmscat, tcUseraction, listselected);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.setrmscatlookup(rmscat, tcUseraction, listselected);
                     }
@@ -639,7 +686,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).getrmschildcat();
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.getrmschildcat();
                     }
@@ -675,7 +724,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).setrmschildcat(rmschild, tcUseraction);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.setrmschildcat(rmschild, tcUseraction);
                     }
@@ -711,7 +762,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllBusinessIntel(Client.CurrentUserObj).submodifyPledge(lstsubmodifypledge);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.submodifyPledge(lstsubmodifypledge);
                     }
@@ -746,7 +799,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllBusinessIntel(Client.CurrentUserObj).SaveModifyPledgeeCode(lstUnMkPledgeStk);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.SaveModifyPledgeeCode(lstUnMkPledgeStk);
                     }
@@ -783,7 +838,9 @@ namespace FenraTo.MasterProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        outcome.mResult = new BLL.bllClientInformation(Client.CurrentUserObj).CheckDuplicateValue(vDuplicateValue, vCheckFor);
+                    } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         outcome.mResult = proxy.CheckDuplicateValue(vDuplicateValue, vCheckFor);
                     }

@@ -44,7 +44,9 @@ namespace FenraTo.QueryDataProxy
                     // for CurrentUserObj. Otherwise it goes to a fresh data-service client created
                     // for this call.
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = (Model.clsZipFile)new BLL.bllStockRecoBenToDel(CurrentUserObj).Stockreco(tdPayindate, tnAngleselection, tdAuctionPayindate, tdCloseoutdate);
+                    }
                     else
                     {
 
@@ -92,7 +94,11 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local and remote paths receive the same arguments in the same order.
+                        // Keep both lists in step when a parameter is added.
+                        mResult = (Model.clsZipFile)new BLL.bllStockRecoBenToDel(CurrentUserObj).StockrecoBreakup(tdPayindate, tnAngleselection, tcClientcode, tcBranchcode, tcScripcode, tdAuctionPayindate, tdCloseoutdate);
+                    }
                     else
                     {
 
@@ -135,7 +141,11 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local business layer returns the file name through a ref parameter,
+                        // in the position after tcFinancialYear.
+                        mResult = (Model.clsZipFile)new BLL.bllRelRiskFact(CurrentUserObj).RelRiskFact(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatacriteria, tcFirmFilter, tnBalancemargin, tnProductgroup, tnClitypeusd, tnProdtypeusd, tnBdrcodeusd, tnClicatusd, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tnIncludemargin, tdCommoditydate, tcComFirmnumber, tnSchemeper, p_Opt, tnDelayedpaycharges, tnDpCharges, tdDpStartdate, tdDpenddate, tnBentopoolcharge, tnIntercharge, tnOffmarket, tdMarketdate, tnInpercentage, tnBothside, tnPerscriponlyonce, tcDematfilter, tnExcludepoa, tcFinancialYear, ref lcXmlFileName, tnLoginFirm, tnSpanchargecode, tnFuturereceipt, tdSpandate, tnIgnorecusaaccount, tnIgnorePoabenefitflag, tnage, tnDeducttodayqty, tdPoadate, tnIgnoreFundedstocks, tnExcludeSebimtfledgerbalance);
+                    }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -179,7 +189,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = (Model.clsZipFile)new BLL.bllRelRiskFact(CurrentUserObj).RelRiskFactBreakup(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatacriteria, tcFirmnumber, tnBalancemargin, tnProductgroup, tcClientcode, tcBranchcode, tdCommoditydate, tcComFirmnumber, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tnIncludemargin, tdSpandate, tnIgnorecusaaccount, tnAboveage, tnIgnorePoabenefitflag, tdPoadate, tnIgnoreFundedstocks);
+                    }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -220,7 +232,12 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local business method is named getExchangeDetails while the service
+                        // method is GetExchangeDetails. Both are reached through the same argument
+                        // pair.
+                        mResult = (Model.clsZipFile)new BLL.bllRelRiskFact(CurrentUserObj).getExchangeDetails(tdTransactiondate, OptionName);
+                    }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -257,7 +274,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = (Model.clsZipFile)new BLL.bllRelRiskFact(CurrentUserObj).getFormAssignSetting(tdTransactiondate, OptionName);
+                    }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -294,7 +313,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = (Model.clsZipFile)new BLL.bllRelRiskFact(CurrentUserObj).GetDates(tdTransactiondate, OptionName);
+                    }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -332,7 +353,11 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // In two-tier mode the local GetStockLimit method supplies the result that
+                        // the service exposes as SaveStockLimitFile.
+                        mResult = (string)new BLL.bllRelRiskFact(CurrentUserObj).GetStockLimit(tcFirmnumber, tcFilename, tdStartdate);
+                    }
                     else
                     {
                         lvQueryserviceclient = ServiceFactory.CreateQuanevoDataClient();
@@ -387,7 +412,12 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier == true)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // p_Error goes in by ref, so the caller's original value reaches the
+                        // business layer and can be overwritten. Whatever it holds after the call
+                        // is reported.
+                        mResult = (Model.clsZipFile)new BLL.bllMarRiskMonitor(CurrentUserObj).MarginFundingriskfactor(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatastring, tcUserid, tcUserpass, tcDatacriteria, tcFirmnumber, tnBalancemargin, tnProductgroup, tnLoginFirmSetting, lcXmlFileName, tcFinancialyear, OptionType, tnFuturereceipt, tnExcludeSuspendedscrip, tdSpandate, tnIgnorePoabenefitflag, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tnIncludemargin, tnTransfermodeclearance, tnIgnoreAdhoc, ref p_Error, ref ExpFileDet, tlCallingfromDashBoard, tcClientcode, tnIgnorecusaaccount, tnage, tnIgnorePOAValuation, tnDeducttodayqty, tdPoadate, ref lcExpXmlFileName, tnIgnoreCashVarmargin, tnExcludeSebimtfledgerbalance);
+                    }
                     else
                     {
 

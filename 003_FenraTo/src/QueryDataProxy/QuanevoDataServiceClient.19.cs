@@ -16,7 +16,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllDematCharges(CurrentUserObj).bllBenChargesFill();
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -53,7 +55,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllMarRiskMonitor(CurrentUserObj).CreateTable();
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -129,7 +133,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLL.BLLClientwiseBrokerage(CurrentUserObj).getBrokerageDetails();
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -167,7 +173,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLClientwiseBrokerage(CurrentUserObj).getBrokerage(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcTransactiontype, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, lcFirmFilter, tnEntireproduct, tcProductfilter, lcReportOutput, OptionType, "", "");
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -205,7 +213,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLClientwiseBrokerage(CurrentUserObj).getDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcTransactiontype, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, lcFirmFilter, lcProductFilter, ctxtFileName, tnCopies, gcTelnoFen, lcReportOutput, gcSetupDate, gcSetupTime, lcReportNo, lcReportSelect, tnEntireproduct, tcProductfilter, OptionType, tcStartclientname, tcEndclientname);
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -243,7 +253,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLNbfcExpo(CurrentUserObj).getNbfcscripDetails(tnDatasessionid, tdStartdate, tdEnddate, tdMarketdate, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcMainstring, tcSubstring);
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -281,7 +293,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        Result = new BLL.BLLNbfcExpo(CurrentUserObj).getNbfcDetails();
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -319,7 +333,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLNbfcExpo(CurrentUserObj).getDosFile(tnDatasessionid, tdStartdate, tdEnddate, tdMarketdate, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcMainstring, tcSubstring, p_XmlFileName, ctxtFileName, tnCopies, gcTelnoFen, gcSetupDate, gcSetupTime);
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -357,7 +373,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.BLLClientwiseBrokerage(CurrentUserObj).getClientlisttable(tnAngleselection, lcFilter);
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -395,7 +413,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBranchwise(CurrentUserObj).getBranchExpense(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcFirmfilter, tcoptnname, PreFinancialYear);
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -433,7 +453,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
 				    if (TwoTier) 
-				    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				    {
+                        mResult = new BLL.bllBranchwise(CurrentUserObj).getExpenDetails();
+				    }
 				    else 
 				    {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -470,7 +492,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBranchwise(CurrentUserObj).getDosBranchExpnFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcFirmfilter, ctxtFileName, tnCopies, gcTelnoFen, gcSetupDate, gcSetupTime, lcReportType, PreFinancialYear);
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -508,7 +532,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCashSegmentCumulative(CurrentUserObj).getCashSegmentFill(_OptionType);
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();
@@ -548,7 +574,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllCashSegmentCumulative(CurrentUserObj).getCashCumulativeDetails(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, EntireAccounts, tnReportOutType, IncludeCharges, tnExcludeOptionsbf, ref tcOutputfile);
+                    }
                     else
                     {
                         obj = ServiceFactory.CreateQuanevoDataClient();

@@ -10,7 +10,9 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile mResult = null;
                 string tcFullFilePath = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashPlustTransDetails(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcCashTransactiontype, tcFoTransactiontype, tlIgnorebroughtforward, tcClientfilter, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, ref tcFullFilePath);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashPlustTransaction(out tcFullFilePath, tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcCashTransactiontype, tcFoTransactiontype, tlIgnorebroughtforward, tcClientfilter, tcFirmFilter, tcProductfilter, tcScripFilter, OptType);
                     }
@@ -36,7 +38,9 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile _ClientDet = null;
                 string p_OutFile = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashSegmentClientList(_Angleselection, _Ordercriteria, _MainString, _tcFirmFilter);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashSegClientList(_Angleselection, _Ordercriteria, _MainString, _tcFirmFilter);
                     }
@@ -63,7 +67,9 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile _ClientDet = null;
                 string p_OutFile = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashSegmentClientPDFList(_Angleselection, _Ordercriteria, _MainString, _tcFirmFilter, ref _ClientDet, ref p_OutFile);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashSegmentClientPDFList(out _ClientDet, out p_OutFile, _Angleselection, _Ordercriteria, _MainString, _tcFirmFilter);
                     }
@@ -88,7 +94,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.BLLClientwiseBrokerage(client.CurrentUserObj).getcompanylisttable(tnAngleselection, lcFilter);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCompanylisttable(tnAngleselection, lcFilter);
                     }
@@ -111,7 +119,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getTransactionDetailsDosFile(ClientCode, objCashPlusFilterCriteria, _listParam, tnReportOutType);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getGlobalNetPostionDosReport(ClientCode, objCashPlusFilterCriteria, _listParam, tnReportOutType);
                     }
@@ -134,7 +144,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashSegmentDosFile(ClientCode, objCashSegmentFilterCriteria, _listParam, _ClientList, vClientListFileName);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashSegmentDosReport(ClientCode, objCashSegmentFilterCriteria, _listParam, _ClientList, vClientListFileName);
                     }
@@ -158,7 +170,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashSegmentCostBasisDos(ClientCode, objCashSegmentFilterCriteria, _listParam, _ClientList);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashSegCostBasisDosReport(ClientCode, objCashSegmentFilterCriteria, _listParam, _ClientList);
                     }
@@ -181,7 +195,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getCashSegmentCostBasis(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcClientfilter, tcSubstring, tchavingfilter, tcFirmFilter, tnMarkethistory, tdMarketdate, tcProductfilter, tnShowpendingtrades);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getCashSegmentCostBasisDetails(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcClientfilter, tcSubstring, tchavingfilter, tcFirmFilter, tnMarkethistory, tdMarketdate, tcProductfilter, tnShowpendingtrades);
                     }
@@ -204,7 +220,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getJobbingDelivery(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmFilter, OptType);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getJobbingDelivery(tnAngleselection, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tcClientfilter, tnFirmselection, tcFirmFilter, OptType);
                     }
@@ -228,7 +246,9 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile mResult = null;
                 string vXmlFileName = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllFirmIntialMarginExposureCalculation(client.CurrentUserObj).derpossummary(tnDatasessionid, tcExchangecode, tcBooktypecode, tnVallan, tdTransactiondate, tcDbfalias, tnAngleselection, tcBackend, tnOnlyfofa, tdFinancedate, tnExcludebillspan, tlFamily, tnOnlyviolation, tnViolationamount, tcOrderdataby, tnIgnoresubbroker, tnClienttrades, tnFoStocks, tnMarginstock, tcSettlementfilter, tnIlliquidpickup, tdIlliquiddate, tnAllSms, tnCorporateCollateralfactor, ref vXmlFileName, tnPickupltp, tdMarketdate);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.derpossummary(out vXmlFileName, tnDatasessionid, tcExchangecode, tcBooktypecode, tnVallan, tdTransactiondate, tcDbfalias, tnAngleselection, tcBackend, tnOnlyfofa, tdFinancedate, tnExcludebillspan, tlFamily, tnOnlyviolation, tnViolationamount, tcOrderdataby, tnIgnoresubbroker, tnClienttrades, tnFoStocks, tnMarginstock, tcSettlementfilter, tnIlliquidpickup, tdIlliquiddate, tnAllSms, tnCorporateCollateralfactor, tnPickupltp, tdMarketdate);
                     }
@@ -253,7 +273,9 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile mResult = null;
                 string tcRiskfile = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllFirmIntialMarginExposureCalculation(client.CurrentUserObj).OmnenowRisklimitfile(tcFilepath, tcDeposxmlfile, tcVersionnumber, tlOmnesysfile, tcExchangeoperation, tnIgnoreProvider, ref tcRiskfile);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.OmnenowRisklimitfile(out tcRiskfile, tcFilepath, tcDeposxmlfile, tcVersionnumber, tlOmnesysfile, tcExchangeoperation, tnIgnoreProvider);
                     }
@@ -277,7 +299,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllFirmIntialMarginExposureCalculation(client.CurrentUserObj).DosFONOPLFileCreation(cZipFileName, calledFor, tnCopies, CompName, TranDate, LedgerDate, Exchange, OutputFileName);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.DosFONOPLFileCreation(cZipFileName, calledFor, tnCopies, CompName, TranDate, LedgerDate, Exchange, OutputFileName);
                     }
@@ -301,7 +325,9 @@ namespace FenraTo.QueryDataProxy {
                 Model.clsZipFile mResult = null;
                 int nCclposting = 0;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllBillSummary(client.CurrentUserObj).Billsummary(tcBackend, tnDatasessionid, tcDbfalias, tnIncludejv, tnAngleselection, tcBillsumfilter, tcLedgersumfilter, tdLedgerdate, tnClearbalance, tdTransactiondate, ref nCclposting, false);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.BillSummary(tcBackend, tnDatasessionid, tcDbfalias, tnIncludejv, tnAngleselection, tcBillsumfilter, tcLedgersumfilter, tdLedgerdate, tnClearbalance, tdTransactiondate, out nCclposting);
                     }
@@ -325,7 +351,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllBillSummary(client.CurrentUserObj).DosBillSum(cZipFileName, calledFor, tnCopies, CompName, TranDate, LedgerDate);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.DosBillSumFileCreation(cZipFileName, calledFor, tnCopies, CompName, TranDate, LedgerDate);
                     }
@@ -348,7 +376,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (client.TwoTier) {
+                        mResult = new BLL.bllCashSegmentCumulative(client.CurrentUserObj).getPortfolioposition(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tcBackend, tcMainstring, tcSubstring, tcClientfilter, tnMarkethistory, tdMarketdate, tcFirmfilter, OptType);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         mResult = serviceClient.getPortfolioposition(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tcBackend, tcMainstring, tcSubstring, tcClientfilter, tnMarkethistory, tdMarketdate, tcFirmfilter, OptType);
                     }

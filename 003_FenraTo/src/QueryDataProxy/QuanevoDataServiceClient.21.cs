@@ -16,7 +16,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllCashSegmentCumulative objCashSegmentCumulative = new BLL.bllCashSegmentCumulative(this.CurrentUserObj);
+                        objClientInfoResult = objCashSegmentCumulative.getPortfolioDosFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tcBackend, tcMainstring, tcSubstring, tcClientfilter, tnMarkethistory, tdMarketdate, tcFirmfilter, tnFileType, tncopies, tcfilename, tcOptionType, tcCriteria, ref OutputType);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -44,7 +47,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllIntialMarginStatement objInitialMarginStatement = new BLL.bllIntialMarginStatement(this.CurrentUserObj);
+                        objClientInfoResult = objInitialMarginStatement.getExchProductDetails(tdTransactiondate);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -75,7 +81,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllIntialMarginStatement objInitialMarginStatement = new BLL.bllIntialMarginStatement(this.CurrentUserObj);
+                        objClientInfoResult = objInitialMarginStatement.LoadIntiakMarginGrid(tcInitialMarginParam);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -106,7 +115,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllIntialMarginStatement objInitialMarginStatement = new BLL.bllIntialMarginStatement(this.CurrentUserObj);
+                        objClientInfoResult = objInitialMarginStatement.getClientList(_Angleselection, _Ordercriteria,_Fostring,_StartClientCode, _EndClientCode, _StartClientName, _EndClientName, _ClientFilter);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -138,7 +150,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllIntialMarginStatement objInitialMarginStatement = new BLL.bllIntialMarginStatement(this.CurrentUserObj);
+                        objClientInfoResult = objInitialMarginStatement.getDosInitialmargin(tcInitialMarginParam, tcfilename, tncopies, tnFileType, OptionTyp, ref OutputType,1);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -166,7 +181,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllstocklimitviolation objLimitstocklimitviolation = new BLL.bllstocklimitviolation(this.CurrentUserObj);
+                        objClientInfoResult = objLimitstocklimitviolation.getStocklimitViolationDosFile(tcfirmnumber, tdPOAdate, tnIgnorefirm, tcNBFCfirmnumber, txtfilename, tnCopies, tcTelnofen, tnAscenorder, tcOrderwise, tnTurnover, tcOutputType,tcPoadate);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -194,7 +212,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllstocklimitviolation objLimitstocklimitviolation = new BLL.bllstocklimitviolation(this.CurrentUserObj);
+                        objClientInfoResult = objLimitstocklimitviolation.getNBFCScripExpo(tcfirmnumber, tdPOAdate, tnIgnorefirm,tcNBFCfirmnumber,tnAscendingorder, tcOrderwise);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -222,7 +243,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllstocklimitviolation objLimitstocklimitviolation = new BLL.bllstocklimitviolation(this.CurrentUserObj);
+                        objClientInfoResult = objLimitstocklimitviolation.GetFirm(ref RoleButtonArrey);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -250,7 +274,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllInterSettlementTransfer objBllInterSettlementTransfer = new BLL.bllInterSettlementTransfer(this.CurrentUserObj);
+                        objClientInfoResult = objBllInterSettlementTransfer.GetExchanges();
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -278,7 +305,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBillDataGeneration objBllBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
+                        objClientInfoResult = objBllBillDataGeneration.getSavedSettlements();
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -306,7 +336,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
+                        objClientInfoResult = objBillDataGeneration.getSelectionDetails(ref RoleButtonArrey);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -335,7 +368,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
+                        objClientInfoResult = objBillDataGeneration.getSettlementMaster(tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, ref nCommodity);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -363,7 +399,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
+                        objClientInfoResult = objBillDataGeneration.getJVDetails(_FilterCriteria);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -391,7 +430,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
+                        objClientInfoResult = objBillDataGeneration.getClientInfo(_Filter, _AngleSelection);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -419,7 +461,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
+                        objClientInfoResult = objBillDataGeneration.getBillPrefix(_MainFilter, _SubFilter, _AngleSelection);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -447,7 +492,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
+                        objClientInfoResult = objBillDataGeneration.ExecuteProcedures(objBillDataGenerationEntity, true);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -474,7 +522,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
+                        objBillDataGeneration.Execute_ContractNumber(objBillDataGenerationEntity);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -502,7 +553,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllValidateBillDataGeneration objBillDataGeneration = new BLL.bllValidateBillDataGeneration(this.CurrentUserObj);
+                        objClientInfoResult = objBillDataGeneration.ValidateBillDataGeneration(_objBillDataGenerationEntity, true);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -530,7 +584,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllValidateBillDataGeneration objBillDataGeneration = new BLL.bllValidateBillDataGeneration(this.CurrentUserObj);
+                        objClientInfoResult = objBillDataGeneration.GlobalBillDataGeneration(_objBillDataGenerationEntity);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
@@ -558,7 +615,10 @@ namespace FenraTo.QueryDataProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBillDataGeneration objbill = new BLL.bllBillDataGeneration(this.CurrentUserObj);
+                        objClientInfoResult = objbill.CreateXMLfile(objByte);
+                    }
                     else
                     {
                         FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();

@@ -65,7 +65,12 @@ namespace FenraTo.QueryDataProxy {
                 // when the call throws before assigning it.
                 outcome.p_OutputType = string.Empty;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // In two-tier mode the business layer runs in-process with the current
+                        // user object, and the output type comes back through a ref parameter in
+                        // the middle of the argument list.
+                        outcome.mResult = new BLL.bllClientControl(this.Client.CurrentUserObj).GetDosClientControl(tdStartdate, tdEnddate, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorefirmnumber, tnIgnoresubbroker, tdSpandate, tnApplycredit, tnIncludebenbalance, tdPoadate, tcFirmfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirstExch, tcSecondExch, tcThirdExch, tcFourthExch, tnOrderBy, tnAscending, tcFilterBy, tcfilename, tncopies, tnFileType, tcFirmname, tcFamilyfilter, tcSubgroupfilter, tcTeamleaderfilter, tcIntroducerfilter, tcRelmanagerfilter, tcDealerfilter, tdMarketdate, tnUptodate, PreFinancialYear, ref outcome.p_OutputType, tnApprovedscrips);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         // The remote contract returns the same output as an out parameter placed
                         // first. Both argument lists must stay in the same order as the fields
@@ -138,7 +143,9 @@ namespace FenraTo.QueryDataProxy {
                 // Empty rather than null, so a failed call still reports a usable file name.
                 outcome.tcFileName = string.Empty;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        outcome.mResult = new BLL.bllNotionalProfitLossDer(this.Client.CurrentUserObj).getClientList(_Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate, ref outcome.tcFileName);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         // The file name is an out parameter placed first here, but a ref parameter
                         // placed last in the local call.
@@ -196,7 +203,9 @@ namespace FenraTo.QueryDataProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        outcome.mResult = new BLL.bllNotionalProfitLossDer(this.Client.CurrentUserObj).getContConfPDFClientList(_Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         outcome.mResult = client.getContConfPDFClientList(_Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate);
                     }
@@ -249,7 +258,9 @@ namespace FenraTo.QueryDataProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        outcome.mResult = new BLL.bllNotionalProfitLossDer(this.Client.CurrentUserObj).getNotionalProfitLoss(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tlIncludebf, tlOptionsatprevclose, IsSMS);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         outcome.mResult = client.getNotionalProfitLoss(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tlIncludebf, tlOptionsatprevclose, IsSMS);
                     }
@@ -290,7 +301,9 @@ namespace FenraTo.QueryDataProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        outcome.mResult = new BLL.bllNotionalProfitLossDer(this.Client.CurrentUserObj).getNotionalProfitLossDosFile(Clientcodes, objNotionalPrfLossFilterCriteria);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         outcome.mResult = client.getNotionalProfitLossDosFile(Clientcodes, objNotionalPrfLossFilterCriteria);
                     }
@@ -329,7 +342,12 @@ namespace FenraTo.QueryDataProxy {
                 outcome.Worker = this;
                 outcome._Exception = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // The local method name differs from the service operation name
+                        // (SendEmailBll vs SendEmail). Both are called with the same parameter
+                        // object.
+                        new BLL.bllSMS(this.Client.CurrentUserObj).SendEmailBll(_EmailParam);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         client.SendEmail(_EmailParam);
                     }
@@ -368,7 +386,11 @@ namespace FenraTo.QueryDataProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // The local method name carries a Bll suffix; the remote operation is
+                        // GetNotionalReportName.
+                        outcome.mResult = new BLL.bllNotionalProfitLossDer(this.Client.CurrentUserObj).GetNotionalReportNameBll(objNotionalProfitLoss);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         outcome.mResult = client.GetNotionalReportName(objNotionalProfitLoss);
                     }
@@ -409,7 +431,9 @@ namespace FenraTo.QueryDataProxy {
                 // Empty, not null, if the call fails.
                 outcome.tcXmlFileName = string.Empty;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        outcome.mResult = new BLL.bllStockLimit(this.Client.CurrentUserObj).getStockLimitDetails(tdTransactionDate, ref outcome.tcXmlFileName);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         // The remote out parameter comes first, while the local ref parameter
                         // comes last.
@@ -451,7 +475,11 @@ namespace FenraTo.QueryDataProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // The local method is getDepositorName while the remote one is
+                        // getDepositoryList. Keep the two in step if either is renamed.
+                        outcome.mResult = new BLL.bllBenificiaryToPool(this.Client.CurrentUserObj).getDepositorName();
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         outcome.mResult = client.getDepositoryList();
                     }
@@ -490,7 +518,9 @@ namespace FenraTo.QueryDataProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        outcome.mResult = new BLL.bllBenificiaryToPool(this.Client.CurrentUserObj).GetNormalClients(ClientCategory);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         outcome.mResult = client.GetNormalClients(ClientCategory);
                     }
@@ -560,7 +590,11 @@ namespace FenraTo.QueryDataProxy {
                 outcome.tblInstruction = string.Empty;
                 extraOutput = string.Empty;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // Two ref outputs sit mid-list in the local call: tblInstruction after
+                        // ClientCategory, and extraOutput after tnCusaaccount.
+                        outcome.mResult = new BLL.bllBenificiaryToPool(this.Client.CurrentUserObj).GetBeneficiaryToPool(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdHoldingupto, tcDpid, tnProductpickup, tnNotionalentries, tcDepository, tcFilepath, tdTransactiondate, tcTransfercritieria, tcBackend, tdExecutiondate, ClientCategory, ref outcome.tblInstruction, tnIgnoreSpanclient, tnOfferforbuy, tcScripcode, tcExchangecode, tcBooktypecode, tnSettlement, tnIgnorePledgeqty, tdPledgedate, tnCusaaccount, ref extraOutput, tnUccInstruction);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         // The remote call places tblInstruction first and extraOutput second to
                         // last. Any new argument must be added in the matching position in both
@@ -630,7 +664,11 @@ namespace FenraTo.QueryDataProxy {
                 // even after a failure.
                 outcome.WarningMsg = string.Empty;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // WarningMsg is a ref parameter after tnCusaaccount here, and the first
+                        // out parameter remotely.
+                        outcome.mResult = new BLL.bllBenificiaryToPool(this.Client.CurrentUserObj).GetBenToPoolExport(ListFileName, BentopoolFile, serial, tcCertificatesubject, tcDpcode, tnDirectexport, tndatasessionid, tdExecutiondate, tcOperation, tcTransfercriteria, tnEdpmversion, tnSpeedeexport, tnPrefixformat, tcTransferreasoncode, tctransfer, tnPhysicaltransfer, tnOfferforbuy, tnCusaaccount, ref outcome.WarningMsg, tcNseXmlfile, tnEasiformat, tnUccFormat, tnBlockwithearlypayin);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         outcome.mResult = client.GetBenToPoolExport(out outcome.WarningMsg, ListFileName, BentopoolFile, serial, tcCertificatesubject, tcDpcode, tnDirectexport, tndatasessionid, tdExecutiondate, tcOperation, tcTransfercriteria, tnEdpmversion, tnSpeedeexport, tnPrefixformat, tcTransferreasoncode, tctransfer, tnPhysicaltransfer, tnOfferforbuy, tnCusaaccount, tcNseXmlfile, tnEasiformat, tnUccFormat, tnBlockwithearlypayin);
                     }
@@ -676,7 +714,10 @@ namespace FenraTo.QueryDataProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // The same five arguments in the same order go to both paths.
+                        outcome.mResult = new BLL.bllBenificiaryToPool(this.Client.CurrentUserObj).UpdateSlipBookNumberUsed(Used, CBooktypeCode, BookNumber, slipBook, ExchCode);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         outcome.mResult = client.UpdateSlipBookNumberUsed(Used, CBooktypeCode, BookNumber, slipBook, ExchCode);
                     }
@@ -729,7 +770,11 @@ namespace FenraTo.QueryDataProxy {
                 outcome._Exception = null;
                 outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.Client.TwoTier) {
+                        // In two-tier mode this runs through bllTransactions, not the notional P&L
+                        // business class.
+                        outcome.mResult = new BLL.bllTransactions(this.Client.CurrentUserObj).getTransactions(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tnStockExchangeCode, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname);
+                    } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         outcome.mResult = client.getTransactions(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tnStockExchangeCode, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname);
                     }

@@ -22,7 +22,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllTransactions(CurrentUserObj).getTransactionDosFile(ClientCode, objNotionalPrfLossFilterCriteria);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -54,7 +56,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllTransactions(CurrentUserObj).GetTxnReportName(objNotionalProfitLoss);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -89,7 +93,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBrokTally(CurrentUserObj).getAutobooktypetransfer(tnAngleSelection, tcMainDematsettlementfilter, tcCashsettlementfilter, tcNodelsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcExCashSettlementfilter,out tcFileName1,out tcFileName2, tdTransactionDate);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -122,7 +128,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBrokTally(CurrentUserObj).SaveAutobooktypetransfer(tcDelFilename, tcToBeDelFilename, tdExecutionDate, tdDoExecutionDate, tdTransactionDate);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -154,7 +162,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBrokTally(CurrentUserObj).getExchObligationData(loExchange, loSegmentPermitted, loExchangeOperation, tdStartDate, tdEndDate, lnIncludeCustodian, WapOperation);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -185,7 +195,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBrokTally(CurrentUserObj).getExchObligationDetails();
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -217,7 +229,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBrokTally(CurrentUserObj).getBranchDetails(tnOptionType, out RoleButtonArrey);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -249,7 +263,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBrokTally(CurrentUserObj).getBrokTally(tdTransactiondate, tcBillfilter, tcLedgerfilter, tcBranchfilter, tnAngleselection, tcCashfilter, tcFofilter, tnIncludecustodian);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -281,7 +297,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBrokTally(CurrentUserObj).getBrokTallyDosFile(objBrokTallyCriteria);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -314,7 +332,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllBrokTally(CurrentUserObj).GetBrokTallyReportNameBll(objBrokTallyCriteria);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -346,7 +366,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllUltimateStatusDelivery(CurrentUserObj).getGeneralUltimateStatusDetails();
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -377,7 +399,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllUltimateStatusDelivery(CurrentUserObj).getNetFinalDelivery(tnAngleselection, tcFirmFilter, tdStartdate, tnProductgroup, tcClientfilter, tcScripfilter,
+                        tnLoginfirm, _ProductFilter, tnOnlymismatch, IsDashBoad);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -410,7 +435,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllUltimateStatusDelivery(CurrentUserObj).getNetFinalClientList(_Angleselection, _Ordercriteria, _MainString, tdPoadate);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -441,7 +468,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllUltimateStatusDelivery(CurrentUserObj).getUltimateDosFile(ClientCode, objUltimateStatusDeliveryCriteria);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -472,7 +501,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientSpanMargin(CurrentUserObj).getClientSpanMargin(Transactiondate, Angleselection, Clientfilter, Scripfilter, Mainstring, Previousdate, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tlBrowseData);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -503,7 +534,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientSpanMargin(CurrentUserObj).getSpanMarginDosFile(ClientCode, objClientSpanMarginCriteria, tlBrowseData);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -534,7 +567,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientSpanMargin(CurrentUserObj).getSettleDtls(tcExchange, tdTransactiondate);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -565,7 +600,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllClientSpanMargin(CurrentUserObj).getClientSpanClientList(_Angleselection, _MainString, _ClientCode, _ScripCode, tcExchange, _CheckLedgerBalance);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -596,7 +633,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllMarRiskMonitor(CurrentUserObj).GetDates(tdTransactiondate);
+                    }
                     else
                     {
                         var client = ServiceFactory.CreateQuanevoDataClient();
@@ -630,7 +669,9 @@ namespace FenraTo.QueryDataProxy
                  try
                  {
                      if (TwoTier)
-                     { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                     {
+                         mResult = new BLL.bllMarRiskMonitor(CurrentUserObj).GetMarginMonitorDates(tdStartDate, tdEndDate);
+                     }
                      else
                      {
                          var client = ServiceFactory.CreateQuanevoDataClient();

@@ -11,7 +11,13 @@ namespace FenraTo.QueryDataProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+                        // The one-argument overload passes an empty option name to the business
+                        // layer, but calls getMasterDet remotely rather than
+                        // getCommonMasterDetails. The two tiers reach different remote operations
+                        // for this lookup.
+                        mResult = new BLL.bllBeneficiaryHolding(CurrentUserObj).GetMasterDetails(tcSelection, "");
+					}
 					else
 					{
                         QuanevoDataService client = ServiceFactory.CreateQuanevoDataClient();
@@ -42,7 +48,9 @@ namespace FenraTo.QueryDataProxy {
 				try
 				{
 					if (this.TwoTier)
-					{ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					{
+                        mResult = new BLL.bllBeneficiaryHolding(CurrentUserObj).GetMasterDetails(tcSelection, vOptionName);
+					}
 					else
 					{
                         QuanevoDataService client = ServiceFactory.CreateQuanevoDataClient();

@@ -28,7 +28,12 @@ namespace FenraTo.QueryDataProxy
                     // with the current user's object. Otherwise a remote service client is created
                     // for this one call.
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // A new business object is built per call, so no state is shared between
+                        // concurrent requests.
+                        BLL.bllTurnoverdetails bllTurnoverdetails = new BLL.bllTurnoverdetails(this.CurrentUserObj);
+                        mResult = bllTurnoverdetails.getTurnovrClient(tnAngleselection, tcOrdercriteria, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, lcFilter);
+                    }
                     else
                     {
                         // A separate client is obtained for each request instead of reusing this
@@ -77,7 +82,13 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllTurnoverdetails bllTurnoverdetails = new BLL.bllTurnoverdetails(this.CurrentUserObj);
+                        // In two-tier mode the out parameter comes after the inputs, followed by a
+                        // trailing literal 1 that the remote path does not send. Keep these
+                        // positions exactly when editing either call.
+                        mResult = bllTurnoverdetails.getDosClientTurnplusbrok(_Turnover, tcfilename, tncopies, tnFileType, OptionTyp, out p_OutputType, 1);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -114,7 +125,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLActualsettlementReport bllActualsettlementReport = new BLL.BLLActualsettlementReport(this.CurrentUserObj);
+                        mResult = bllActualsettlementReport.getActualsettlementofclfund(dTransactionDate, dMarketDate);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -149,7 +163,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLActualsettlementReport bllActualsettlementReport = new BLL.BLLActualsettlementReport(this.CurrentUserObj);
+                        mResult = bllActualsettlementReport.SaveUpdateActualsettlementofclFund(mdataParam);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -178,7 +195,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.BLLActualsettlementReport bllActualsettlementReport = new BLL.BLLActualsettlementReport(this.CurrentUserObj);
+                        mResult = bllActualsettlementReport.getDateforFundAndSecurity(dTransactionDate);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -210,7 +230,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllCashSegmentCumulative bllCashSegmentCumulative = new BLL.bllCashSegmentCumulative(this.CurrentUserObj);
+                        mResult = bllCashSegmentCumulative.getActualprofitloss(_ActualprofitlossParam, OptType);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -244,7 +267,11 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllCashSegmentCumulative bllCashSegmentCumulative = new BLL.bllCashSegmentCumulative(this.CurrentUserObj);
+                        // The business layer takes the out parameter last.
+                        mResult = bllCashSegmentCumulative.getDosActualprofitloss(_ActualprofitlossParam, tcfilename, tncopies, tnFileType, OptType, out p_OutputType);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -280,7 +307,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBeneficiaryHolding bllBeneficiaryHolding = new BLL.bllBeneficiaryHolding(this.CurrentUserObj);
+                        mResult = bllBeneficiaryHolding.getStockAgeing(tnEntireexchange, tcExchange, tdHoldingdate, tcBeneficiaryfilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tdMarketdate);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -313,7 +343,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBeneficiaryHolding bllBeneficiaryHolding = new BLL.bllBeneficiaryHolding(this.CurrentUserObj);
+                        mResult = bllBeneficiaryHolding.getStockAgeingDosfile(tnEntireexchange, tcExchange, tdTransactiondate, tcBeneficiaryfilter, tcFileName, tnCopies, p_OutputType, tcBendpcodefilter, RunDate, RunTime, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tdMarketdate);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -348,7 +381,13 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllBusinessIntel bllBusinessIntel = new BLL.bllBusinessIntel(this.CurrentUserObj);
+                        // In two-tier mode this maps to getPledgeDtlsDosfile on bllBusinessIntel.
+                        // The remote operation name differs, but the arguments are the same and in
+                        // the same order.
+                        mResult = bllBusinessIntel.getPledgeDtlsDosfile(tdHoldingupto, tdMarketdate, tcPledgefilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tcFileName, tnCopies, p_OutputType);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -381,7 +420,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllStockRecoBenToDel bllStockRectoBentoDel = new BLL.bllStockRecoBenToDel(this.CurrentUserObj);
+                        mResult = bllStockRectoBentoDel.getStockValuation(tnAngleselection, tdHoldingupto);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -415,7 +457,11 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllStockRecoBenToDel bllStockRectoBentoDel = new BLL.bllStockRecoBenToDel(this.CurrentUserObj);
+                        // The business layer takes the out parameter last.
+                        mResult = bllStockRectoBentoDel.getDosStockValuation(tnAngleselection, tdHoldingupto, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput, out p_OutputType);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -451,7 +497,13 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllCashSegmentCumulative bllCashSegment = new BLL.bllCashSegmentCumulative(this.CurrentUserObj);
+                        // In two-tier mode the bill summary DOS report is produced by
+                        // getCashSegmentDosFile, which has a different name from the remote
+                        // operation.
+                        mResult = bllCashSegment.getCashSegmentDosFile(ClientCode, objCashSegmentFilterCriteria, _listParam, _ClientList, vClientListFileName);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -484,7 +536,12 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllCashSegmentCumulative bllCumulative = new BLL.bllCashSegmentCumulative(this.CurrentUserObj);
+                        // The two-tier call adds a trailing literal 1 that the remote call below
+                        // does not pass.
+                        mResult = bllCumulative.getBillsummaryInformation(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, MainString, tdStartDate, tdEndDate, OptionType,1);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -518,7 +575,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllNotionalProfitLossDer bllNotionalProfitLossDer = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj);
+                        mResult = bllNotionalProfitLossDer.getDematClientList(_Angleselection, _Ordercriteria, _Mainstring, _Substring);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -551,7 +611,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllNotionalProfitLossDer bllNotionalProfitLossDer = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj);
+                        mResult = bllNotionalProfitLossDer.getCompanyList(_Angleselection, _Substring);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -584,7 +647,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllNotionalProfitLossDer bllNotionalProfitLossDer = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj);
+                        mResult = bllNotionalProfitLossDer.getScripMaster(tcMainString, tcClientorScrip);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();
@@ -617,7 +683,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        BLL.bllNotionalProfitLossDer bllNotionalProfitLossDer = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj);
+                        mResult = bllNotionalProfitLossDer.getDematpluspledgeholding(tnAngleselection, tdStartdate, tdEnddate, tcClientfilter, tcStartclientnamefilter, tcEndclientnamefilter, tcStartclientcode, tcEndclientcode, tnPickupLtp, tdMarketdate, tnProductbreakup);
+                    }
                     else
                     {
                         QueryDataProxy.QuanevoDataService mProxyClient = ServiceFactory.CreateQuanevoDataClient();

@@ -24,7 +24,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllNotionalProfitLossDer(CurrentUserObj).getShareIODematDosFile(Clientcodes, objNotionalPrfLossFilterCriteria);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -47,7 +49,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllPoolDetails(CurrentUserObj).getPoolDetails(param);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -70,7 +74,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllPoolDetails(CurrentUserObj).getPoolDetailsDosfile(param);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -93,7 +99,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllCashBankRegi(CurrentUserObj).getCBankSummary(tcCashbankcode,tdStartdate,tdEnddate, tnParticularexchange,tcExchangecode,tnEntirebranch,tcBranchcode,tnProductcode,tnEntireZone,tcZonefilter,tnEntireregion,tcRegionfilter, PreFinancialYear);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -116,7 +124,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllCashBankRegi(CurrentUserObj).getCBankSummaryDos(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tcBranchcode, tnProductcode, p_OutputType, p_XmlFileName,lcDosFileName,tnCopies,tcCashbankName , tncopgReportoutput ,tnEntireexchange, tnEntirebranch,TelnoFen, tnEntFirm,Firmname, tnEntireZone, tcZonefilter, tnEntireregion,tcRegionfilter,tcproductDisp, tcPrOption);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -141,7 +151,11 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllCashBankRegi(CurrentUserObj).getCashBankSummary(tcCashbankcode.Trim(), tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode,
+                                                                 tnEntirebranch, tcBranchcode, tnProductcode, tcOption, tnEntireZone, tcZonefilter, tnEntireregion,tcRegionfilter,PreFinancialYear,
+                                                                 out p_OutputType);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -166,7 +180,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllNormalInterDepository(CurrentUserObj).getNotionalTransfer(tcExchangecode, tcBooktypecode, tnSettlement, tcRcbdlfile, tdTransactiondate, tcBooktype, tcDepository, tcExchangeOperation, out tcFiletoimport, tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tdExecutiondate, tcFiletype);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -189,7 +205,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllNormalInterDepository(CurrentUserObj).getNotionalTransferDosFile(tcDepository, tcAddress, tcDpId, tcFileName, tcExchange, tcBookType, tnSettlement, tcCMBPID, tdExecutionDate, tcOutputFileName, tnNoOfCopies, tnExtraBlankLine, tcAction);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -213,7 +231,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllNormalInterDepository(CurrentUserObj).ExportNotionalTransfer(tcXmlfile, tdExecutiondate, tnDirectexport, tnTransnet, tnSettlementPocket, tcDepository, tcOperation, tcExchangecode, tnSettlement, tcGroupCode, tcDpCode, tcFiletoimport,out vFileDetail);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -236,7 +256,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllBeneficiaryHolding(CurrentUserObj).getPOAtoNBFCExport(tcCertificatesubject, tcDpcode, tnDirectexport, tcFilepath, tcBentopoolXmlfile, tdExecutiondate, tnEdpmversion, tnSpeedeexport, tnPrefixformat, tcTransferreasoncode, tcTransferreason, tnPhysicaltransfer, tcDepository, tcTransfercriteria, tcInstructiontype, tnFreezerecords);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -259,7 +281,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllBenificiaryToPool(CurrentUserObj).ExportDeliveryPosition(tcXmlfile, tcDpCode, tnSpeedeformat, tnDirectexport, tdExecutiondate, tnNsdledpm, tcDepository, tnTransnet, tdTransDate);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -282,7 +306,10 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        bllBenificiaryToPool bllobj = new bllBenificiaryToPool(CurrentUserObj);
+                        _Result = bllobj.getDepositoryForDelPos();
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -305,7 +332,11 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        bllLDClassLibrary bllobj = new bllLDClassLibrary(CurrentUserObj);
+                        _Result = bllobj.CommonRolesDetails(AddRole, EditRole, DeleteRole, ref RoleButtonArrey);
+                        RoleButton = new List<string>(RoleButtonArrey);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -328,7 +359,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllBusinessIntel(CurrentUserObj).GetPledgeDetails(tdHoldingupto, tdMarketdate, tcPledgefilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();
@@ -351,7 +384,9 @@ namespace FenraTo.QueryDataProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        _Result = new bllEarlyPayIn(CurrentUserObj).ExportEarlyPayin(tcXmlfile, tcDpCode, tnSpeedeformat, tnActualpayin, tnDirectexport, tdExecutiondate, tnNsdledpm, tcDepository, tnTransnet, tdPreviousexecutiondate, tlPrincipaltoearlypayin, tcTransfercriteria, tnPrefixformat, tcTransferreasoncode, tcTransferreason, tnPhysicaltransfer, tnEasiformat, tnDailyscripmaster, tdTransactiondate);
+                    }
                     else
                     {
                         var proxy = ServiceFactory.CreateQuanevoDataClient();

@@ -16,7 +16,9 @@ namespace FenraTo.QueryDataProxy {
                 // In two-tier mode the business layer runs in this process under the current user
                 // object; otherwise a fresh service client from the factory makes the same call
                 // remotely.
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllEarlyPayIn(this.CurrentUserObj).GetNotionalfile(filename);
+                }
                 else {
                     // A new client is created for each call and its call runs synchronously, so
                     // every request pays the cost of opening a channel.
@@ -57,7 +59,9 @@ namespace FenraTo.QueryDataProxy {
             // Result.
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj).getCollateralStatement(tnAngleselection, tcClientfilter, tcStartclientname, tcEndclientname, tdStartTransactiondate, tdEndTransactiondate, tcStatus, tcExchangecode, tcStartclientcode, tcEndclientcode, tcFileName, tnNoOfCopies, tnPageSkip, tcReportselect);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.getCollateralStatement(tnAngleselection, tcClientfilter, tcStartclientname, tcEndclientname, tdStartTransactiondate, tdEndTransactiondate, tcStatus, tcExchangecode, tcStartclientcode, tcEndclientcode, tcFileName, tnNoOfCopies, tnPageSkip, tcReportselect);
@@ -85,7 +89,9 @@ namespace FenraTo.QueryDataProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllCashSegmentCumulative(this.CurrentUserObj).getDerBillBreakup(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmfilter, tcProductfilter, tcScripfilter, tnExcludeOptionsbf);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.getDerBillBreakup(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmfilter, tcProductfilter, tcScripfilter, tnExcludeOptionsbf);
@@ -111,7 +117,9 @@ namespace FenraTo.QueryDataProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllBranchwise(this.CurrentUserObj).getJournalacctbifur(tdStartdate, tdEnddate, tnIgnorefirmnumber, tcMainstring, tcFirmfilter, tcGroupcode);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.getJournalacctbifur(tdStartdate, tdEnddate, tnIgnorefirmnumber, tcMainstring, tcFirmfilter, tcGroupcode);
@@ -137,7 +145,9 @@ namespace FenraTo.QueryDataProxy {
             System.Exception _Exception = null;
             string mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllCashSegmentCumulative(this.CurrentUserObj).getAccountaddress(tcMainstring, tcAccountFilter);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.getAccountaddress(tcMainstring, tcAccountFilter);
@@ -163,7 +173,9 @@ namespace FenraTo.QueryDataProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllTurnoverdetails(this.CurrentUserObj).getSEBIMTFClientlist(_Client);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.getSEBIMTFClientlist(_Client);
@@ -188,7 +200,9 @@ namespace FenraTo.QueryDataProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllTurnoverdetails(this.CurrentUserObj).Sebimtfclientreport(_param);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.Sebimtfclientreport(_param);
@@ -213,7 +227,9 @@ namespace FenraTo.QueryDataProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllBillSummary(this.CurrentUserObj).SebimtfSaudaOthtransfer(tnProductcode, tcProducttype, tcExchangecode, tcBooktypecode, tnSettlement, tcSqExchangecode, tcSqbooktypcode, tnSqsettlement, tnIgnoremargincheck, tnSebimtfinboth, tcT1Booktypecode, tnT1Settlement, tcT1Sqbooktypcode, tnT1Sqsettlement);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.SebimtfSaudaOthtransfer(tnProductcode, tcProducttype, tcExchangecode, tcBooktypecode, tnSettlement, tcSqExchangecode, tcSqbooktypcode, tnSqsettlement, tnIgnoremargincheck, tnSebimtfinboth, tcT1Booktypecode, tnT1Settlement, tcT1Sqbooktypcode, tnT1Sqsettlement);
@@ -243,7 +259,9 @@ namespace FenraTo.QueryDataProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllBillSummary(this.CurrentUserObj).SaveSebimtfSaudaothertransfer(tnProductcode, tcSebimtfxmlfile, tcExchangecode, tcBooktypecode, tnSettlement, tcSqExchangecode, tcSqbooktypcode, tnSqsettlement, tdTransactiondate, tnIgnoremargincheck, tcProducttype, tcCashsettlementfilter, tnSaveNormalTrade, tdPreviousdate, tdBankpreviousdate, tnClearBalance, tdFinancedate, tnIncludefo, tnApplyelmonNormalstk, tdVardate, tnIncludenormalstk, tnIncludemarginac, tdSqoffdate, tdGlobalstartdate, tdFundedstockdate, tdSpandate, tnIncludemarginbenstocks, tdPoadate, tcSebimtfMainxmlfile, tnStopfurthertransfer, tnIncludenoneligible, tcVoucherseries, tdVoucherdate, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tcSeriestag, tcOffsettaccount, tnSqoffsebimtffirst, tnFundedstockatcost, tnSebimtfinbothexchng, tnIgnoreIntradayTrades, tnMarksebimtffirst, tnIncluderepledge, tnCtclDefaultSquareoff, tcT1Booktypecode, tnT1Settlement, tcT1Sqbooktypcode, tnT1Sqsettlement);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.SaveSebimtfSaudaothertransfer(tnProductcode, tcSebimtfxmlfile, tcExchangecode, tcBooktypecode, tnSettlement, tcSqExchangecode, tcSqbooktypcode, tnSqsettlement, tdTransactiondate, tnIgnoremargincheck, tcProducttype, tcCashsettlementfilter, tnSaveNormalTrade, tdPreviousdate, tdBankpreviousdate, tnClearBalance, tdFinancedate, tnIncludefo, tnApplyelmonNormalstk, tdVardate, tnIncludenormalstk, tnIncludemarginac, tdSqoffdate, tdGlobalstartdate, tdFundedstockdate, tdSpandate, tnIncludemarginbenstocks, tdPoadate, tcSebimtfMainxmlfile, tnStopfurthertransfer, tnIncludenoneligible, tcVoucherseries, tdVoucherdate, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tcSeriestag, tcOffsettaccount, tnSqoffsebimtffirst, tnFundedstockatcost, tnSebimtfinbothexchng, tnIgnoreIntradayTrades, tnMarksebimtffirst, tnIncluderepledge, tnCtclDefaultSquareoff, tcT1Booktypecode, tnT1Settlement, tcT1Sqbooktypcode, tnT1Sqsettlement);
@@ -268,7 +286,9 @@ namespace FenraTo.QueryDataProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllBillSummary(this.CurrentUserObj).SebimtfSaudatransfer(tnProductcode, tcProducttype, tdTransactiondate, tdPreviousdate, tdBankpreviousdate, tnClearBalance, tdFinancedate, tnIncludefo, tnApplyelmonNormalstk, tdVardate, tnIncludenormalstk, tnIncludemarginac, tdSqoffdate, tcExchangecode, tcBooktypecode, tnSettlement, tcSqExchangecode, tcSqbooktypcode, tnSqsettlement, tdGlobalstartdate, tdFundedstockdate, tdSpandate, tnIncludemarginbenstocks, tdPoadate, tnIncludenoneligible, tnFundedstockatcost, tnMarksebimtffirst, tnSebimtfinbothexchng, tnIncluderepledge, tnCtclDefaultSquareoff, tcT1Booktypecode, tnT1Settlement, tcT1Sqbooktypcode, tnT1Sqsettlement);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.SebimtfSaudatransfer(tnProductcode, tcProducttype, tdTransactiondate, tdPreviousdate, tdBankpreviousdate, tnClearBalance, tdFinancedate, tnIncludefo, tnApplyelmonNormalstk, tdVardate, tnIncludenormalstk, tnIncludemarginac, tdSqoffdate, tcExchangecode, tcBooktypecode, tnSettlement, tcSqExchangecode, tcSqbooktypcode, tnSqsettlement, tdGlobalstartdate, tdFundedstockdate, tdSpandate, tnIncludemarginbenstocks, tdPoadate, tnIncludenoneligible, tnFundedstockatcost, tnMarksebimtffirst, tnSebimtfinbothexchng, tnIncluderepledge, tnCtclDefaultSquareoff, tcT1Booktypecode, tnT1Settlement, tcT1Sqbooktypcode, tnT1Sqsettlement);
@@ -293,7 +313,9 @@ namespace FenraTo.QueryDataProxy {
             System.Exception _Exception = null;
             Model.EmailParameter mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllClientControl(this.CurrentUserObj).GetClientEmailDetails(cClientCode);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.GetClientEmailDetails(cClientCode);
@@ -319,7 +341,9 @@ namespace FenraTo.QueryDataProxy {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllBeneficiaryHolding(this.CurrentUserObj).getbenaccount(tdStartdate, tdenddate, tnPledgetminus1, tcExchangeOperation, tnIncludeOwnPoaccount, lcFileName, tnNewFormat, tcExchangecode, tcEndDate, tnIgnoreRemissier, tnSingleproaccount);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     mResult = instance.getbenaccount(tdStartdate, tdenddate, tnPledgetminus1, tcExchangeOperation, tnIncludeOwnPoaccount, lcFileName, tnNewFormat, tcExchangecode, tcEndDate, tnIgnoreRemissier, tnSingleproaccount);
@@ -348,7 +372,9 @@ namespace FenraTo.QueryDataProxy {
             // completion event carries an empty string in slot 1, never null.
             string tcexporfile = string.Empty;
             try {
-                if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (TwoTier) {
+                    mResult = new BLL.bllBeneficiaryHolding(this.CurrentUserObj).getbenfilexport(tcFilepath, tcxmlfilename, dtstartdate, out tcexporfile, tcOperation, tcExchangecode, tnOldformat, lcFileName);
+                }
                 else {
                     QuanevoDataServiceClient instance = ServiceFactory.CreateQuanevoDataClient();
                     // The service proxy fills the out parameter in the same way as the business

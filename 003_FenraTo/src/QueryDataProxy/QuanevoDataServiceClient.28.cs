@@ -25,7 +25,13 @@ namespace FenraTo.QueryDataProxy {
             try {
                 // TwoTier picks the path for this call only. It is read once per call, so toggling
                 // it mid-flight does not affect a call already running.
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    // In two-tier mode the business object is built per call from CurrentUserObj,
+                    // so it always reflects the current user. The in-process call takes the
+                    // trailing string by ref, while the service contract returns it as out. Both
+                    // fill the same local.
+                    mResult = new bllmutualfundSM(this.CurrentUserObj).getregofsec(tdStartDate, tdEndDate, tcStartclientcode, tcEndclientcode, tcClientfilter, tnAngleselection, tcFirmfilter, tcoptname, tnEntireProduct, tcProductfilter, ref lcuccrecofile);
+                }
                 else {
                     // A new service client is created for every call rather than reusing this
                     // instance. The remote call happens on that new client.
@@ -70,7 +76,10 @@ namespace FenraTo.QueryDataProxy {
             mResult = null;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    // The business object is constructed with the current user for each call.
+                    mResult = new bllCashSegmentCumulative(this.CurrentUserObj).getGlobalposadd(tcXmlfile, OptionType);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.getGlobalposadd(tcXmlfile, OptionType);
@@ -101,7 +110,9 @@ namespace FenraTo.QueryDataProxy {
             mResult = null;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).GetDashBoardSelectionCriteria(vDashBoardCriteria, dTransactiondate);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.GetDashBoardSelectionCriteria(vDashBoardCriteria, dTransactiondate);
@@ -131,7 +142,9 @@ namespace FenraTo.QueryDataProxy {
             mResult = null;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).GetDashBoradClientListTable(nAngleSelection, cOrderCriteria, cMainString, cSubString);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.GetDashBoradClientListTable(nAngleSelection, cOrderCriteria, cMainString, cSubString);
@@ -161,7 +174,9 @@ namespace FenraTo.QueryDataProxy {
             mResult = null;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).GetClientInformation(vClientCode, Optype);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.GetClientInformation(vClientCode, Optype);
@@ -191,7 +206,9 @@ namespace FenraTo.QueryDataProxy {
             mResult = null;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).GetClientImages(vClientCode, vFirmNo, vDpBoid, vSoftwareType);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.GetClientImages(vClientCode, vFirmNo, vDpBoid, vSoftwareType);
@@ -221,7 +238,9 @@ namespace FenraTo.QueryDataProxy {
             mResult = null;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).GetClientNotes(vClientCode, vSoftwareType);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.GetClientNotes(vClientCode, vSoftwareType);
@@ -254,7 +273,12 @@ namespace FenraTo.QueryDataProxy {
             vError = string.Empty;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    // The in-process path calls the NSDL-named business method and passes IsNSDL,
+                    // so the depository choice is made inside that method. The argument list here
+                    // differs from the remote call's.
+                    mResult = new bllDashBoard(this.CurrentUserObj).NSDLClientWiseHolding(p_HoldingDate, p_ClosingDate, p_FromClientCode, p_ToClientCode, p_FinYear, p_Ledgerbal, p_NoHolding, IsNSDL, vFirmNumber, vDp_ID, ref vError);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.DPClientWiseHolding(p_HoldingDate, p_ClosingDate, p_FromClientCode, p_ToClientCode, p_FinYear, p_Ledgerbal, p_NoHolding, IsNSDL, vFirmNumber, vDp_ID, p_cBoidMultiple, out vError);
@@ -291,7 +315,9 @@ namespace FenraTo.QueryDataProxy {
             vClosingDate = default(System.DateTime);
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).GetCDSLClosingDate22(ref vClosingDate);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.GetCDSLClosingDate22(out vClosingDate);
@@ -326,7 +352,9 @@ namespace FenraTo.QueryDataProxy {
             vError = string.Empty;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).NSDLClientWiseTransaction(p_FromTransactionDate, p_ToTransactionDate, p_FromClientCode, p_ToClientCode, p_SortOrder, p_FinYear, p_HoldingLedgerbal, p_NoHolding, IsNSDL, vFirmNumber, vDp_ID, ref vError);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.DPClientWiseTransaction(p_FromTransactionDate, p_ToTransactionDate, p_FromClientCode, p_ToClientCode, p_SortOrder, p_FinYear, p_HoldingLedgerbal, p_NoHolding, IsNSDL, vFirmNumber, vDp_ID, out vError);
@@ -360,7 +388,9 @@ namespace FenraTo.QueryDataProxy {
             vError = string.Empty;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).NSDLClientWiseLedger(p_FromTransactionDate, p_ToTransactionDate, p_FromClientCode, p_ToClientCode, p_SortOrder, p_FinancialYear, IsNSDL, vFirmNumber, vDp_ID, ref vError);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.DPClientWiseLedger(p_FromTransactionDate, p_ToTransactionDate, p_FromClientCode, p_ToClientCode, p_SortOrder, p_FinancialYear, IsNSDL, vFirmNumber, vDp_ID, out vError);
@@ -393,7 +423,9 @@ namespace FenraTo.QueryDataProxy {
             vError = string.Empty;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).NSDLClientInstructions(p_ClientCode, p_FromInstructionDate, p_ToInstructionDate, p_FormSlipNo, p_ToSlipNo, p_SettlementNo, p_InstructionsType, p_FinancialYear, IsNSDL, vFirmNumber, vDp_ID, ref vError);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.DPClientInstructions(p_ClientCode, p_FromInstructionDate, p_ToInstructionDate, p_FormSlipNo, p_ToSlipNo, p_SettlementNo, p_InstructionsType, p_FinancialYear, IsNSDL, vFirmNumber, vDp_ID, out vError);
@@ -432,7 +464,9 @@ namespace FenraTo.QueryDataProxy {
             vSignature = null;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).NSDLClientInformation(p_ClientCode, p_IsHolding, p_IsTransaction, p_IsLedgerBalance, p_IsInstruction, p_IsFees, p_IsSignature, p_IsDemat, p_IsRemat, p_FinancialYear, IsNSDL, vFirmNumber, vDp_ID, vCDSLAllHolding, vCDSLFromDate, vCDSLToDate, ref vSignature, ref vError);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.DPClientInformation(p_ClientCode, p_IsHolding, p_IsTransaction, p_IsLedgerBalance, p_IsInstruction, p_IsFees, p_IsSignature, p_IsDemat, p_IsRemat, p_FinancialYear, IsNSDL, vFirmNumber, vDp_ID, vCDSLAllHolding, vCDSLFromDate, vCDSLToDate, out vSignature, out vError);
@@ -468,7 +502,11 @@ namespace FenraTo.QueryDataProxy {
             vError = string.Empty;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    // vError is passed by ref, so the empty string set above is the value
+                    // GetNSDLParam receives.
+                    mResult = new bllDashBoard(this.CurrentUserObj).GetNSDLParam(Clientcode, vIsFinanciaYear, vIsDpDetails, vIsHoldingDates, ref vError);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.GetDPParam(Clientcode, vIsFinanciaYear, vIsDpDetails, vIsHoldingDates, IsNSDL, out vError);
@@ -499,7 +537,9 @@ namespace FenraTo.QueryDataProxy {
             mResult = null;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllDashBoard(this.CurrentUserObj).getMiscDetails(tcClientCode, MISCDataContext);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.getMiscDetails(tcClientCode, MISCDataContext);
@@ -529,7 +569,9 @@ namespace FenraTo.QueryDataProxy {
             mResult = null;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    mResult = new bllCashDerFinPortfolio(this.CurrentUserObj).GetClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, OrderCriteria, tcMainstring, tcSubstring, tcBackend, tcFirmFilter);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     mResult = client.GetClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, OrderCriteria, tcMainstring, tcSubstring, tcBackend, tcFirmFilter);
@@ -559,7 +601,11 @@ namespace FenraTo.QueryDataProxy {
             mResult = null;
 
             try {
-                if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier == true) {
+                    // The backend name is passed as the fixed literal "Oracle" on both paths. The
+                    // caller cannot choose it.
+                    mResult = new bllCashDerFinPortfolio(this.CurrentUserObj).GetCashDerFinPortfolio(tdStartdate, tdEnddate, tdPoadate, tdFinancialstartdate, tnAngleselection, "Oracle", tcMainstring, tcSubstring, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname);
+                }
                 else {
                     client = ServiceFactory.CreateQuanevoDataClient();
                     // Same literal as the two-tier call. Both must change together, or the two

@@ -7,7 +7,9 @@ namespace FenraTo.QueryDataProxy {
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
         
         public System.Threading.Tasks.Task<Model.clsZipFile> NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) {
-            if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (this.TwoTier) {
+                return new BLL.bllDashBoard(this.CurrentUserObj).NbfcctrlAsync(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
+            }
             QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
             return QuanevoDataClient.NbfcctrlAsync(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
         }
@@ -17,7 +19,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllDashBoard(this.CurrentUserObj).Nbfcctrl(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
+                    }
                     else
                     {
                         var QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
@@ -37,7 +41,9 @@ namespace FenraTo.QueryDataProxy {
         }
         
         public System.Threading.Tasks.Task<Model.clsZipFile> IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) {
-            if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (this.TwoTier) {
+                return new BLL.bllDashBoard(this.CurrentUserObj).IVRLogDetailsAsync(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
+            }
             QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
             return QuanevoDataClient.IVRLogDetailsAsync(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
         }
@@ -47,7 +53,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllDashBoard(this.CurrentUserObj).IVRLogDetails(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
+                    }
                     else
                     {
                         var QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
@@ -67,7 +75,9 @@ namespace FenraTo.QueryDataProxy {
         }
         
         public System.Threading.Tasks.Task<System.Collections.Generic.List<string>> GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole) {
-            if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (this.TwoTier) {
+                return new BLL.bllLDClassLibrary(this.CurrentUserObj).GetRolesDetailsAsync(AddRole, EditRole, DeleteRole);
+            }
             QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
             return QuanevoDataClient.GetRolesDetailsAsync(AddRole, EditRole, DeleteRole);
         }
@@ -77,7 +87,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 System.Collections.Generic.List<string> mResult = new System.Collections.Generic.List<string>();
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllLDClassLibrary(this.CurrentUserObj).GetRolesDetails(AddRole, EditRole, DeleteRole);
+                    }
                     else
                     {
                         var QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
@@ -97,7 +109,9 @@ namespace FenraTo.QueryDataProxy {
         }
         
         public System.Threading.Tasks.Task<Model.clsZipFile> getProbableBreakAsync(Model.ShortageDeliveryEntity param) {
-            if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (this.TwoTier) {
+                return new BLL.bllShortageDelivery(this.CurrentUserObj).getProbableBreakAsync(param);
+            }
             QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
             return QuanevoDataClient.getProbableBreakAsync(param);
         }
@@ -107,7 +121,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllShortageDelivery(this.CurrentUserObj).getProbableBreak(param);
+                    }
                     else
                     {
                         var QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
@@ -127,7 +143,9 @@ namespace FenraTo.QueryDataProxy {
         }
         
         public System.Threading.Tasks.Task<Model.clsZipFile> getExchProbableBreakAsync(Model.ShortageDeliveryEntity param) {
-            if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (this.TwoTier) {
+                return new BLL.bllShortageDelivery(this.CurrentUserObj).getExchProbableBreakAsync(param);
+            }
             QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
             return QuanevoDataClient.getExchProbableBreakAsync(param);
         }
@@ -137,7 +155,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllShortageDelivery(this.CurrentUserObj).getExchProbableBreak(param);
+                    }
                     else
                     {
                         var QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();

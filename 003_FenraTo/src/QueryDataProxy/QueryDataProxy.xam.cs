@@ -11,7 +11,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.BLLClientDematConf(this.CurrentUserObj).demattransaction(tcDatacriteria, tdStartdate, tdEnddate, tnIncludebeneficiary, tcClientfilter, tnEntireexchange, tcExchangecode, tcStartclientnamefilter, tcEndclientnamefilter);
+                    }
                     else {
                         QuanevoDataServiceClient client = ServiceFactory.CreateQuanevoDataClient();
                         mResult = client.demattransaction(tcDatacriteria, tdStartdate, tdEnddate, tnIncludebeneficiary, tcClientfilter, tnEntireexchange, tcExchangecode, tcStartclientnamefilter, tcEndclientnamefilter);
@@ -41,7 +43,10 @@ namespace FenraTo.QueryDataProxy {
                 // delivers a non-null output type at index 1.
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        // The business layer fills the output type through a ref parameter.
+                        mResult = new BLL.BLLClientDematConf(this.CurrentUserObj).getDosdemattransaction(tcDatacriteria, tdStartdate, tdEnddate, tnIncludebeneficiary, tnEntireexchange, tcExchangecode, tnConfirmationStment, tnFileType, tncopies, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, ref p_OutputType);
+                    }
                     else {
                         QuanevoDataServiceClient client = ServiceFactory.CreateQuanevoDataClient();
                         // The service proxy returns the output type as an out parameter in the
@@ -74,7 +79,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllArbitrageSummary(this.CurrentUserObj).getArbitrageSummary(tdStartdate, tdEnddate, tdMarketdate, tdProfitStartdate, tdProfitEnddate, tdProfitmarketdate, tnAngleselection);
+                    }
                     else {
                         QuanevoDataServiceClient client = ServiceFactory.CreateQuanevoDataClient();
                         mResult = client.getArbitrageSummary(tdStartdate, tdEnddate, tdMarketdate, tdProfitStartdate, tdProfitEnddate, tdProfitmarketdate, tnAngleselection);
@@ -101,7 +108,11 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        // Two-tier mode maps to GetDates rather than a method of the same name as
+                        // the service operation.
+                        mResult = new BLL.bllArbitrageSummary(this.CurrentUserObj).GetDates(tdTransactiondate);
+                    }
                     else {
                         QuanevoDataServiceClient client = ServiceFactory.CreateQuanevoDataClient();
                         mResult = client.getLastTradeDate(tdTransactiondate);
@@ -131,7 +142,9 @@ namespace FenraTo.QueryDataProxy {
                 // index 1.
                 string p_OutputType = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllArbitrageSummary(this.CurrentUserObj).getDosArbitrageSmry(tdStartdate, tdEnddate, tdMarketdate, tdProfitStartdate, tdProfitEnddate, tdProfitmarketdate, tnAngleselection, tnFileType, tncopies, tcfilename, OptionType, ref p_OutputType);
+                    }
                     else {
                         QuanevoDataServiceClient client = ServiceFactory.CreateQuanevoDataClient();
                         mResult = client.getDosArbitrageSmry(out p_OutputType, tdStartdate, tdEnddate, tdMarketdate, tdProfitStartdate, tdProfitEnddate, tdProfitmarketdate, tnAngleselection, tnFileType, tncopies, tcfilename, OptionType);
@@ -160,7 +173,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.BLLExciseTaxPayable(this.CurrentUserObj).getDetailsForExcise(lcOption);
+                    }
                     else {
                         QuanevoDataServiceClient client = ServiceFactory.CreateQuanevoDataClient();
                         mResult = client.getDetailsForExcise(lcOption);
@@ -187,7 +202,9 @@ namespace FenraTo.QueryDataProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllTurnoverdetails(this.CurrentUserObj).getClientTurnplusbrok(_Turnover);
+                    }
                     else {
                         QuanevoDataServiceClient client = ServiceFactory.CreateQuanevoDataClient();
                         mResult = client.getClientTurnplusbrok(_Turnover);

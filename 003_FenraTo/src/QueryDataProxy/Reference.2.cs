@@ -403,7 +403,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getSettlementDetails(this.tnDatasessionid, this.tnAngleselection, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.OptionName);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getSettlementDetails(this.tnDatasessionid, this.tnAngleselection, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.OptionName);
                     }
@@ -436,7 +438,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getProbableShortage(this.param);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getProbableShortage(this.param);
                     }
@@ -486,7 +490,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortageDelivery(this.tnAngleselection, this.tnDatasessionid, this.tcBackEnd, this.tcMainstring, this.tcSubstring, this.tnOnlymismatch, this.tcShortagecriteria, this.tcExchangecode, this.tcBooktypecode, this.tnStartsettlement, this.tcNodelfilter, this.tcPhysicalfilter, this.tcDematfilter, this.tcSettlementfilter, this.tcExcelFileName, this.tcFirmFilter, this.tcProductfilter, this.tdMarketdate, false);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getShortageDelivery(this.tnAngleselection, this.tnDatasessionid, this.tcBackEnd, this.tcMainstring, this.tcSubstring, this.tnOnlymismatch, this.tcShortagecriteria, this.tcExchangecode, this.tcBooktypecode, this.tnStartsettlement, this.tcNodelfilter, this.tcPhysicalfilter, this.tcDematfilter, this.tcSettlementfilter, this.tcExcelFileName, this.tcFirmFilter, this.tcProductfilter, this.tdMarketdate);
                     }
@@ -519,7 +525,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortDeliveryDosFile(this.objShortageDeliveryEntity);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getShortDeliveryDosFile(this.objShortageDeliveryEntity);
                     }
@@ -552,7 +560,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getProbableShortDosFile(this.objShortageDeliveryEntity);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getProbableShortDosFile(this.objShortageDeliveryEntity);
                     }
@@ -585,7 +595,10 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        Model.ShortageDeliveryEntity entity = this.objShortageDeliveryEntity;
+                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortageDeliveryRpt(entity.AngleSelection, 1, "Oracle", " ", " ", 1, entity.TransactionType, entity.ExchangeCode, entity.BookType, entity.Settlement, entity.NodelFilter, entity.PhysicalFilter, entity.DematFilter, entity.SettlementFilter, string.Empty, entity.tcProductfilter, entity.tdMarketdate, entity);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.GetShortageReportName(this.objShortageDeliveryEntity);
                     }
@@ -617,7 +630,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getAllCompanies();
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getAllCompanies();
                     }
@@ -649,7 +664,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBenMaster();
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getBenMaster();
                     }
@@ -712,7 +729,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBeneficiaryGrid(this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.ExcelFileName, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getStockAcrossBeneficiary(this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.ExcelFileName, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
                     }
@@ -779,7 +798,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBeneficiaryPOADosFile(this.ctxtFilename, this.p_OutputType, this.tnCopies, this.telnoFen, this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.o, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getBeneficiaryPOADosFile(this.ctxtFilename, this.p_OutputType, this.tnCopies, this.telnoFen, this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.o, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
                     }
@@ -813,7 +834,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getClientAccFilter(this.tnAngleselection, this.lcFilter);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.getClientAccFilter(this.tnAngleselection, this.lcFilter);
                     }
@@ -845,7 +868,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControlDetails();
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.ClientControlDetails();
                     }
@@ -877,7 +902,9 @@ namespace FenraTo.QueryDataProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControlExchPref();
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.ClientControlExchPref();
                     }
@@ -941,7 +968,9 @@ namespace FenraTo.QueryDataProxy {
                 completion.mResult = null;
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControl(this.tdStartdate, this.tdEnddate, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnIgnorefirmnumber, this.tnIgnoresubbroker, this.tdSpandate, this.tnApplycredit, this.tnIncludebenbalance, this.tdPoadate, this.tcFirmfilter, this.tnEntireZone, this.tcZoneFilter, this.tnEntireRegion, this.tcRegionfilter, this.tnEntirebranch, this.tcBranchfilter, this.tcFamilyfilter, this.tcSubgroupfilter, this.tcTeamleaderfilter, this.tcIntroducerfilter, this.tcRelmanagerfilter, this.tcDealerfilter, this.tdMarketdate, this.tnUptodate, this.PreFinancialYear, ref completion.p_OutputType, this.tnApprovedscrips, false);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.ClientControl(out completion.p_OutputType, this.tdStartdate, this.tdEnddate, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnIgnorefirmnumber, this.tnIgnoresubbroker, this.tdSpandate, this.tnApplycredit, this.tnIncludebenbalance, this.tdPoadate, this.tcFirmfilter, this.tnEntireZone, this.tcZoneFilter, this.tnEntireRegion, this.tcRegionfilter, this.tnEntirebranch, this.tcBranchfilter, this.tcFamilyfilter, this.tcSubgroupfilter, this.tcTeamleaderfilter, this.tcIntroducerfilter, this.tcRelmanagerfilter, this.tcDealerfilter, this.tdMarketdate, this.tnUptodate, this.PreFinancialYear, this.tnApprovedscrips);
                     }
@@ -987,7 +1016,9 @@ namespace FenraTo.QueryDataProxy {
                 completion.mResult = null;
                 completion.p_OutputType = string.Empty;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).Clientcontrolbreakup(this.tnAngleselection, this.tcMainstring, this.tcSubstring, this.tcFirmFilter, this.tdPoadate, this.tnProductgroup, this.tcClientcode, this.tcBranchcode, this.tnIgnorecusaaccount, this.tnAboveage, this.tdMarketdate, this.tdSpandate);
+                    } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
                         completion.mResult = serviceClient.Clientcontrolbreakup(this.tnAngleselection, this.tcMainstring, this.tcSubstring, this.tcFirmFilter, this.tdPoadate, this.tnProductgroup, this.tcClientcode, this.tcBranchcode, this.tnIgnorecusaaccount, this.tnAboveage, this.tdMarketdate, this.tdSpandate);
                     }

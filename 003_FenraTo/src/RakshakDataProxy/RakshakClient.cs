@@ -135,7 +135,9 @@ namespace FenraTo.RakshakDataProxy {
                 Model.clsZipFile mResult = null;
                 string vError = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.BLLRakshak(this.CurrentUserObj).getClientSnapShot(vTransactionDate, vClientCode, vBranchCode, vIncludespan, vUseFoQuery, mRakshakUserName, mRakshakPassword, mRakshakDataString, ref vError);
+                    }
                     else
                     {
                         var cRakshak = ServiceFactory.CreateRakshakClient();

@@ -10,7 +10,10 @@ namespace FenraTo.ServiceReference1 {
                 string[] loSettlement = { };
                 try {
                     FenraTo.ServiceReference1.Service1 inst;
-                    if (__service1ClientClient.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (__service1ClientClient.TwoTier) {
+                        inst = new BLL.bllService1(__service1ClientClient.CurrentUserObj);
+                        results = inst.getSettlementmaster(tnDatasessionid, tnAngleselection, tcDatacriteria, p_UserName, p_Password, tcDatastring, tcFirmnumber, tcFinancialyear, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, ref p_Error, loSettlement);
+                    }
                     else {
                         FenraTo.ServiceReference1.Service1Client cl = ServiceFactory.CreateService1Client();
                         results = await cl.getSettlementmasterAsync(tnDatasessionid, tnAngleselection, tcDatacriteria, p_UserName, p_Password, tcDatastring, tcFirmnumber, tcFinancialyear, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, p_Error);
@@ -34,7 +37,10 @@ namespace FenraTo.ServiceReference1 {
                 string[] loSystemsetup = { };
                 try {
                     FenraTo.ServiceReference1.Service1 inst;
-                    if (__service1ClientClient.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (__service1ClientClient.TwoTier) {
+                        inst = new BLL.bllService1(__service1ClientClient.CurrentUserObj);
+                        results = inst.getsetupparameters(tnDatasessionid, tnAngleselection, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, ref p_Error, loSystemsetup);
+                    }
                     else {
                         FenraTo.ServiceReference1.Service1Client cl = ServiceFactory.CreateService1Client();
                         results = await cl.getsetupparametersAsync(tnDatasessionid, tnAngleselection, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, p_Error);
@@ -64,7 +70,10 @@ namespace FenraTo.ServiceReference1 {
                 string HOLoginIpFilter = string.Empty;
                 string PassGrace = string.Empty;
                 try {
-                    if (__service1ClientClient.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (__service1ClientClient.TwoTier) {
+                        BLL.bllService1 inst = new BLL.bllService1(__service1ClientClient.CurrentUserObj);
+                        mResult = inst.getFirmRights(ref LoginDateTime, ref clsDisclaimer, ref OleClass , ref EmployeeID , ref Employeepass , ref HOLoginIpFilter , ref PassGrace , ref tblOTPDet, ref p_Error);
+                    }
                     else {
                         FenraTo.ServiceReference1.Service1Client cl = ServiceFactory.CreateService1Client();
                         mResult = cl.getFirmRights(out LoginDateTime, out clsDisclaimer, out OleClass, out EmployeeID, out Employeepass, out HOLoginIpFilter, out PassGrace, out tblOTPDet, ref p_Error);
@@ -88,7 +97,10 @@ namespace FenraTo.ServiceReference1 {
                 System.Collections.Generic.List<string> tboolinsert = default(System.Collections.Generic.List<string>);
                 try {
                     FenraTo.ServiceReference1.Service1 inst;
-                    if (__service1ClientClient.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (__service1ClientClient.TwoTier) {
+                        inst = new BLL.bllService1(__service1ClientClient.CurrentUserObj);
+                        results = inst.LD_SetJob_Coll(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq, out tboolinsert);
+                    }
                     else {
                         FenraTo.ServiceReference1.Service1Client cl = ServiceFactory.CreateService1Client();
                         results = await cl.LD_SetJob_CollAsync(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq);
@@ -112,7 +124,10 @@ namespace FenraTo.ServiceReference1 {
                 System.Collections.Generic.List<string> tboolinsert = default(System.Collections.Generic.List<string>);
                 try {
                     FenraTo.ServiceReference1.Service1 inst;
-                    if (__service1ClientClient.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (__service1ClientClient.TwoTier) {
+                        inst = new BLL.bllService1(__service1ClientClient.CurrentUserObj);
+                        results = inst.LD_SetJob(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq, out tboolinsert);
+                    }
                     else {
                         FenraTo.ServiceReference1.Service1Client cl = ServiceFactory.CreateService1Client();
                         results = await cl.LD_SetJobAsync(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq);
@@ -153,7 +168,10 @@ namespace FenraTo.ServiceReference1 {
                 Model.clsZipFile mResult = null;
                 (string, byte[]) AbstractEmailDetails = (null,null);
                 try {
-                    if (__service1ClientClient.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (__service1ClientClient.TwoTier) {
+                        BLL.bllService1 inst = new BLL.bllService1(__service1ClientClient.CurrentUserObj);
+                        mResult = inst.LD_PSGLInterface_2(p_Str, tcFinancialyear, out AbstractEmailDetails, srvSendEmailDet, ref p_Error);
+                    }
                     else {
                         FenraTo.ServiceReference1.Service1Client cl = ServiceFactory.CreateService1Client();
                         mResult = cl.LD_PSGLInterface_2(out AbstractEmailDetails, p_Str, tcFinancialyear, srvSendEmailDet, ref p_Error);

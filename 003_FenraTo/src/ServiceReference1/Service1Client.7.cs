@@ -23,7 +23,13 @@ namespace FenraTo.ServiceReference1 {
                     // TwoTier picks the in-process business layer over the remote service. Both
                     // branches have to return the same result shape and fill the message the same
                     // way, or the handlers will behave differently in the two modes.
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllService1 tmpBllObj = new BLL.bllService1(this.CurrentUserObj);
+                        // p_Error is a captured parameter, so ref writes it into the closure. The
+                        // value packed into the event args below is whatever the call left there,
+                        // not what the caller passed in.
+                        mResult = tmpBllObj.LD_AutoPSGLInterface(p_Str, tcFinancialyear, srvSendEmailDet, ref p_Error);
+                    } else {
                         // A fresh client comes from the factory on each call. This instance is
                         // used only to raise the event, so concurrent calls share no channel.
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
@@ -63,7 +69,14 @@ namespace FenraTo.ServiceReference1 {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllService1 tmpBllObj = new BLL.bllService1(this.CurrentUserObj);
+                        // The credentials and the connection-style string are passed straight
+                        // through to the business layer unchanged. Argument order must match the
+                        // service contract, since every parameter is a string and a swap would
+                        // still compile.
+                        mResult = tmpBllObj.AutoCashBank(p_ComionStr, p_LoginDet, p_Str, p_UserName, p_Password, lcDataString, tcFirmnumber, tcFinancialyear, ref p_msg);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         mResult = tmpObj.AutoCashBank(p_ComionStr, p_LoginDet, p_Str, p_UserName, p_Password, lcDataString, tcFirmnumber, tcFinancialyear, ref p_msg);
                     }
@@ -91,7 +104,13 @@ namespace FenraTo.ServiceReference1 {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllService1 tmpBllObj = new BLL.bllService1(this.CurrentUserObj);
+                        // The string parameters sit next to each other, so the order must match
+                        // the business method exactly. A swapped user id and firm number would
+                        // compile without error.
+                        mResult = tmpBllObj.LD_PayrequestSave(p_ComionStr, p_Str, lcDataString, tcUserid, tcUserpass, tcFirmnumber, tcFinancialyear, ref p_Error);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         mResult = tmpObj.LD_PayrequestSave(p_ComionStr, p_Str, lcDataString, tcUserid, tcUserpass, tcFirmnumber, tcFinancialyear, ref p_Error);
                     }
@@ -120,7 +139,10 @@ namespace FenraTo.ServiceReference1 {
                 try {
                     // There is no ref error parameter here, so any failure reaches the handler
                     // only as the captured exception or through the string result.
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllPaymentRequest tmpBllObj = new BLL.bllPaymentRequest(this.CurrentUserObj);
+                        mResult = tmpBllObj.setPaymentRequestModi(lcuploadFileName, ProductCode, tcEntryDoneAt, OptionCalled);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         mResult = tmpObj.LD_SavePayrequest(lcuploadFileName, ProductCode, tcEntryDoneAt, OptionCalled);
                     }
@@ -147,7 +169,12 @@ namespace FenraTo.ServiceReference1 {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllPaymentRequest tmpBllObj = new BLL.bllPaymentRequest(this.CurrentUserObj);
+                        // The result string is passed to the handler as is. A null here is not the
+                        // same as a failure; check Error first.
+                        mResult = tmpBllObj.Payupdate(lcuploadFileName);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         mResult = tmpObj.LD_Save_ProcessReq(lcuploadFileName);
                     }
@@ -176,7 +203,13 @@ namespace FenraTo.ServiceReference1 {
                 // the call, so it can come back as a different object than the one passed in.
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllService1 tmpBllObj = new BLL.bllService1(this.CurrentUserObj);
+                        // The ref arguments p_Error and toGridVal sit in the middle of the list,
+                        // between tcAppType and tnLoginFirm. Adding a parameter in either branch
+                        // means moving both calls together.
+                        mResult = tmpBllObj.LD_PositionFileExport(tcDataString, tcUserid, tcUserpass, tcDataCriteria, tcFirmFilter, tdPOAdate, tcStockfile, tcPOAFile, tcFilePath, tcFirmnumber, tcFinancialYear, tcExportdatafor, tnPoaSeperateFile, tnTodelben, tnPoaseperatefile, tnIgnoresales, tnVarmargin, tnCreditforsalehaircut, tcVersioncontrol, tnBranchsort, tnEntirestock, tcStockOutputFilename, tcPoaOutputFilename, tnExternalpoa, tnDeducttodayqty, tnStocklogic, tnCfshaircut, tnIpaddress, tcAppType, ref p_Error, ref toGridVal, tnLoginFirm, tnSoftwareprovider, tnActiveclients, tnNricfs, tnHasindicator, tnProductcontrol, tcBookType, tcClientFilter, tcExchangeCode, tnIgnoreprovider, tcSelectedFirms, tnIgnoreFirm, tlMarginacrosscompanies, tlPoastockacrosscompanies, tlIgnoreprodr, tnNriclearstocks, tnIgnorePoabenefitflag, tnPersonalhaircut, tnIncludemarginstock, tnIscollateral, tnProductenabled, tnCostaverageprice, tnIgnoreSebimtfmarginstock, tnIncludeSebimtfmarginstock, tnSeperateT1stock, tnStockbifurcation, tnGlobalaverageprice, tnPortfolioprice, tnPoabankseperatefile, tnPoabankhaircut, tnClearstocksfornonpoa, tnAboveage, tnVaratcfhaircut, tnPledgeinvocation, tdTransactiondate, tnIgnoreofferforbuy, tdTranminusdate, tnPledgenosell, tnIncludenonpoa, tnIgnorecusastocks, tnIgnoreSebimtf, tnOnlydefaultproduct, tnIgnorenriclients, tnSarsforsalehaircut, tdEndTransactiondate, tnIncludenonpoafreestocks, tnProductbreakup, tnGlobalnetaverage, tnDeliveryAveragePrice, tnOnlybencusaccount, Tplus5stockenabled, tnFastmethod);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         // This must stay positionally identical to the two-tier call above. The
                         // remote contract is the only check on order.
@@ -207,7 +240,13 @@ namespace FenraTo.ServiceReference1 {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllService1 tmpBllObj = new BLL.bllService1(this.CurrentUserObj);
+                        // The start and end dates are passed as given, with no ordering check
+                        // here. Whether an inverted range is valid is left to the business layer
+                        // or the service.
+                        mResult = tmpBllObj.Auditmenu(tdStartdate, tdEnddate, tnSelectioncriteria, tcOperator, tcFirmnumber, tcFinancialyear, tcDatastring, p_UserName, p_Password, ref p_Error);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         mResult = tmpObj.Auditmenu(tdStartdate, tdEnddate, tnSelectioncriteria, tcOperator, tcFirmnumber, tcFinancialyear, tcDatastring, p_UserName, p_Password, ref p_Error);
                     }
@@ -233,7 +272,10 @@ namespace FenraTo.ServiceReference1 {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllService1 tmpBllObj = new BLL.bllService1(this.CurrentUserObj);
+                        mResult = tmpBllObj.Auditdatabase(tdStartdate, tdEnddate, tcOperator, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, ref p_Error);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         mResult = tmpObj.Auditdatabase(tdStartdate, tdEnddate, tcOperator, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, ref p_Error);
                     }
@@ -259,7 +301,10 @@ namespace FenraTo.ServiceReference1 {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllService1 tmpBllObj = new BLL.bllService1(this.CurrentUserObj);
+                        mResult = tmpBllObj.AuditBranchMaster(tdStartdate, tdEnddate, tcOperator, tcDatastring, tnSelectioncriteria, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, ref p_Error);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         mResult = tmpObj.AuditBranchMaster(tdStartdate, tdEnddate, tcOperator, tcDatastring, tnSelectioncriteria, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, ref p_Error);
                     }
@@ -285,7 +330,12 @@ namespace FenraTo.ServiceReference1 {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllService1 tmpBllObj = new BLL.bllService1(this.CurrentUserObj);
+                        // tdTodaydate is supplied by the caller rather than read from the clock,
+                        // so the result depends on the date the UI passes.
+                        mResult = tmpBllObj.LD_Clientinactive(tnEntiredate, tdStartdate, tdEnddate, tnEntirebranch, tcBranchcode, tcSegment, tdTodaydate, tcDatastring, tcUserid, tcUserpass, tcFirmnumber, tcFinancialyear, tcColCaption, tcOperationType, tcFilePath, ref p_Error, tnAcrosssegment);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         mResult = tmpObj.LD_Clientinactive(tnEntiredate, tdStartdate, tdEnddate, tnEntirebranch, tcBranchcode, tcSegment, tdTodaydate, tcDatastring, tcUserid, tcUserpass, tcFirmnumber, tcFinancialyear, tcColCaption, tcOperationType, tcFilePath, ref p_Error, tnAcrosssegment);
                     }
@@ -311,7 +361,10 @@ namespace FenraTo.ServiceReference1 {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllService1 tmpBllObj = new BLL.bllService1(this.CurrentUserObj);
+                        mResult = tmpBllObj.LD_TradingStatistics(tdStartdate, tdEnddate, tnDatasessionid, tcBackend, tcSegment, tcMainstring, tcDatastring, tcUserid, tcUserpass, tcFirmnumber, tcFinancialyear, tcColCaption, tcOperationType, tcFilePath, tnAcrosssegment, ref p_Error);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         mResult = tmpObj.LD_TradingStatistics(tdStartdate, tdEnddate, tnDatasessionid, tcBackend, tcSegment, tcMainstring, tcDatastring, tcUserid, tcUserpass, tcFirmnumber, tcFinancialyear, tcColCaption, tcOperationType, tcFilePath, tnAcrosssegment, ref p_Error);
                     }
@@ -338,7 +391,13 @@ namespace FenraTo.ServiceReference1 {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        BLL.bllService1 tmpBllObj = new BLL.bllService1(this.CurrentUserObj);
+                        // The ref p_Error sits between tcFirmfilter and tnIncludepreviousyear.
+                        // Keep both branches in step when adding options, as nothing else enforces
+                        // the order.
+                        mResult = tmpBllObj.LD_AgeingResults(tnDatasessionid, tdTransactiondate, tcDatacriteria, tnTotaldays1, tnTotaldays2, tnTotaldays3, tcDbfalias, tnAngleselection, tnAmount, tcBackend, tnIgnorefirmnumber, tcMainstring, tcSubstring, tnTotaldays4, tnTotaldays5, tnTotaldays6, tnTotaldays7, tnTotaldays8, tnTotaldays9, tnTotaldays10, tnTotaldays11, tnTotaldays12, tdMarketDate, tdPoadate, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, tnAgeingasperLD, tcOption, tcBranchcode, tcProductcode, tcSegment, lcXmlFileName, tcFirmfilter, ref p_Error, tnIncludepreviousyear, tnIgnorebounced, tnSebiAgeing, tnExcludeInstitution, tnonlyReconciledentries, tnTerminalcodejoin, tnIncludesetupaccount, tnAgeingonTransactiondate, tcBeneficiarydpid, tcBeneficiarydpcode, tcColumnHeader, tcClientcode, tnTplus2days, tnCreatedate, tnTransfermodeclearance, tnAgeinginallbucket);
+                    } else {
                         Service1Client tmpObj = ServiceFactory.CreateService1Client();
                         mResult = tmpObj.LD_AgeingResults(tnDatasessionid, tdTransactiondate, tcDatacriteria, tnTotaldays1, tnTotaldays2, tnTotaldays3, tcDbfalias, tnAngleselection, tnAmount, tcBackend, tnIgnorefirmnumber, tcMainstring, tcSubstring, tnTotaldays4, tnTotaldays5, tnTotaldays6, tnTotaldays7, tnTotaldays8, tnTotaldays9, tnTotaldays10, tnTotaldays11, tnTotaldays12, tdMarketDate, tdPoadate, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, tnAgeingasperLD, tcOption, tcBranchcode, tcProductcode, tcSegment, lcXmlFileName, tcFirmfilter, ref p_Error, tnIncludepreviousyear, tnIgnorebounced, tnSebiAgeing, tnExcludeInstitution, tnonlyReconciledentries, tnTerminalcodejoin, tnIncludesetupaccount, tnAgeingonTransactiondate, tcBeneficiarydpid, tcBeneficiarydpcode, tcColumnHeader, tcClientcode, tnTplus2days, tnCreatedate, tnTransfermodeclearance, tnAgeinginallbucket);
                     }

@@ -33,7 +33,13 @@ namespace FenraTo.ServiceReference1 {
                     // When TwoTier is true, the business layer runs in this process. Otherwise the
                     // same operation goes through a remote service client.
                     if (awlc.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local layer takes the outputs by ref, so whatever the helper already
+                        // holds is passed in. If the layer leaves a field unchanged, the null or
+                        // empty default set above reaches the event. Argument order differs from
+                        // the remote signature, and each must be kept in step with its own target.
+                        helper.mResult = new BLL.bllService1(awlc.CurrentUserObj).getDebtCredtAnalysis(tnDatasessionid, tdTransactiondate, tcDatacriteria, tnTotaldays1, tnTotaldays2, tnTotaldays3, tcDbfalias, tnAngleselection, tnAmount, tcBackend, tnIgnorefirmnumber, tcMainstring, tcSubstring, tnTotaldays4, tnTotaldays5, tnTotaldays6, tnTotaldays7, tnTotaldays8, tnTotaldays9, tnTotaldays10, tnTotaldays11, tnTotaldays12, tdMarketDate, tdPoadate, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, tnAgeingasperLD, tcOption, tcBranchcode, tcProductcode, tcSegment, lcXmlFileName, tcFirmfilter, ref p_Error, tnIncludepreviousyear, ref helper.ExportFile, tnIgnorebounced, tnSebiAgeing, tnExcludeInstitution, tnonlyReconciledentries, tnTerminalcodejoin, ref helper.GridData, ref helper.tcCashpayindate, ref helper.tcFopayindate, tnIncludesetupaccount, tnAgeingonTransactiondate, ref helper.tcSebiageingdate, tcBeneficiarydpid, tcBeneficiarydpcode, ref helper.tcSebiageingdateMalphodo, ref helper.tcCashpayindateMalphodo, ref helper.tcFopayindateMalphodo, ref helper.tcMalphodoExpFile, tcColumnHeader, tcClientcode, tnTplus2days, tnCreatedate, tnTransfermodeclearance, tnAgeinginallbucket);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateService1Client();
@@ -252,7 +258,12 @@ namespace FenraTo.ServiceReference1 {
                     // TwoTier is read from the owning client at run time, not captured when the
                     // arguments were built.
                     if (inst.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The last argument here is tnDefSqOff. Keep the local and remote argument
+                        // lists in the same order as their own signatures, which differ in where
+                        // the out/ref values sit.
+                        helper.mResult = new BLL.bllService1(inst.CurrentUserObj).Malphodo(tnDatasessionid, tdTransactiondate, tcDatacriteria, tnTotaldays1, tnTotaldays2, tnTotaldays3, tcDbfalias, tnAngleselection, tnAmount, tcBackend, tnIgnorefirmnumber, tcMainstring, tcSubstring, tnTotaldays4, tnTotaldays5, tnTotaldays6, tnTotaldays7, tnTotaldays8, tnTotaldays9, tnTotaldays10, tnTotaldays11, tnTotaldays12, tdMarketDate, tdPoadate, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, tnAgeingasperLD, tcOption, tcBranchcode, tcProductcode, tcSegment, lcXmlFileName, tcFirmfilter, ref p_Error, tnIncludepreviousyear, ref helper.ExportFile, tnIgnorebounced, tnSebiAgeing, tnExcludeInstitution, tnonlyReconciledentries, tnTerminalcodejoin, ref helper.GridData, ref helper.tcCashpayindate, ref helper.tcFopayindate, tnIncludesetupaccount, tnAgeingonTransactiondate, ref helper.tcSebiageingdate, tcBeneficiarydpid, tcBeneficiarydpcode, ref helper.tcSebiageingdateMalphodo, ref helper.tcCashpayindateMalphodo, ref helper.tcFopayindateMalphodo, ref helper.tcMalphodoExpFile, tcColumnHeader, tcClientcode, tnTplus2days, tnCreatedate, tnDefSqOff);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateService1Client();
@@ -333,7 +344,11 @@ namespace FenraTo.ServiceReference1 {
                 try
                 {
                     if (inst.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local path uses bllLDClassLibrary, not bllService1 as the other
+                        // operations do.
+                        helper.mResult = new BLL.bllLDClassLibrary(inst.CurrentUserObj).Sebiblocknewpurchase(tcFirmfilter, lcXmlFileName, OptionName, tnIgnoreprovider, tdFinancedate);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateService1Client();
@@ -403,7 +418,11 @@ namespace FenraTo.ServiceReference1 {
                 try
                 {
                     if (inst.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // p_Error is updated by ref on this object, so the callback sees the value
+                        // written by the call.
+                        helper.mResult = new BLL.bllService1(inst.CurrentUserObj).LD_MarginFundingSave(tdStartdate, tcDatastring, tcUserid, tcUserpass, tcFirmnumber, tcFinancialyear, lcXmlFileName, tnProductgroup, tcOptionType, ref p_Error);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateService1Client();
@@ -570,7 +589,11 @@ namespace FenraTo.ServiceReference1 {
                 try
                 {
                     if (inst.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local call takes ExpFileDet by ref and the remote call takes it by
+                        // out. Both write into the same helper field that the callback reads.
+                        helper.mResult = new BLL.bllService1(inst.CurrentUserObj).LD_MarginFundingriskfactor(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatastring, tcUserid, tcUserpass, tcDatacriteria, tcFirmnumber, tnBalancemargin, tnProductgroup, tnLoginFirmSetting, lcXmlFileName, tcFinancialyear, OptionType, tnFuturereceipt, ref p_Error, ref helper.ExpFileDet, tcFormulatype, tnExcludeSuspendedscrip, tdSpandate, tnIgnorePoabenefitflag, tnChargeInterest, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnChargeabove, tnIncludemargin, tnTransfermodeclearance, tdTransactiondate, tnIgnoreAdhoc, tnIgnorecusaaccount, tnage, tnIgnorePOAValuation, tnDeducttodayqty, tdPoadate, tnOssalespercent, tcOption, tnIgnoreCashVarmargin);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateService1Client();
@@ -636,7 +659,9 @@ namespace FenraTo.ServiceReference1 {
                 try
                 {
                     if (inst.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        helper.mResult = new BLL.bllService1(inst.CurrentUserObj).LD_MarginFundingriskfactorExport(FileName, tcFirmFilter, tcFormulatype, tdTransactiondate, tnOssalespercent, tcOption);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateService1Client();
@@ -767,7 +792,9 @@ namespace FenraTo.ServiceReference1 {
                 try
                 {
                     if (inst.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        helper.mResult = new BLL.bllService1(inst.CurrentUserObj).LD_MarginFundingBreakup(tcBackend, tnDatasessionid, tcDbfalias, tnHaircut, tdStartdate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, tdCashpayindate, tdFopayindate, tcMainstring, tcSubstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tcDatastring, tcUserid, tcUserpass, tcFinancialyear, tcDatacriteria, tcFirmnumber, tnBalancemargin, tnProductgroup, tnLoginFirmSetting, tcClientcode, tcBranchcode, lcXmlFileName, tdSpandate, tnTransfermodeclearance, tnIgnorecusaaccount, tnAboveage, tnIgnorePoabenefitflag, tdPoadate, ref p_Error);
+                    }
                     else
                     {
                         client = ServiceFactory.CreateService1Client();

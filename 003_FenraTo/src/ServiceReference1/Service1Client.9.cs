@@ -20,7 +20,12 @@ namespace FenraTo.ServiceReference1 {
                     // in the remote service through a newly created client. Both branches take the
                     // same arguments in the same order and store their result in the same field,
                     // so handlers cannot tell which path ran.
-                    if (this.awme.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.awme.TwoTier) {
+                        // P_Error is passed by ref straight from this request object. Raise later
+                        // reads it from here, not from the state, so any value the callee wrote
+                        // before throwing is reported together with the exception.
+                        state.mResult = new BLL.bllService1(this.awme.CurrentUserObj).LD_AutoScheduler(this.tnEntireexchange, this.tcExchangecode, this.tnEntirebooktype, this.tcBooktypecode, this.tnStartvallan, this.tnEndvallan, this.tdStartdate, this.tdEnddate, this.tcFirmnumber, this.tnIgnorefirmnumber, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcMainstring, this.tcSubstring, this.tnIgnoreexchange, this.tchavingfilter, this.tcTransactiontype, this.tlIgnorebroughtforward, this.tcClientmasterfilter, this.tnIgnoreExtra, this.tcDatastring, this.tdTransactiondate, this.tcDatacriteria, this.tnTotaldays1, this.tnTotaldays2, this.tnTotaldays3, this.tnTotaldays4, this.tnTotaldays5, this.tnTotaldays6, this.tnAmount, this.tcDbfalias, this.tnEntiredate, this.tnEntirebranch, this.tcBranchcode, this.tcSegment, this.tdTodaydate, this.tnSebiturnover, this.tnAdjustrefund, this.cLDParam1, this.cLDParam2, this.tcRkDataString, this.tdAsOnDate, this.tcExchange, this.tbTradeOnsameTerm, this.tcLocalOutPutDirectory, this.tcCalledFrom, this.tcRkBranchCode, this.tcComputerName, this.tcQuerySelection, this.tbTurnOnStrkPrice, this.tbEntireExchange, this.tcScripCode, this.tcSegmentType, this.tcExpiryDate, this.tcStrikePrice, this.tcOptionType, this.tcUserid, this.tcUserpass, this.tcFinancialyear, this.tcOptionName, this.tcOperationType, this.tcFilePath, this.tnCommodity, this.tcStockOutputFilename, this.tcPositionfile, this.tnProductcontrol, this.tnEntirecompanies, this.tdPoadate, this.tlMarginacrosscompanies, this.tlPoastockacrosscompanies, this.tnListboxitem, this.tcSelectedFirmnumber, this.tlIgnoreprodr, this.tcExportdatafor, this.tnIgnoresales, this.tnVarmargin, this.tnDealermaster, this.tnDealerFrontendcode, this.tcVersioncontrol, this.tnRegionsorting, this.tnEntirestock, this.tnTodelbenefit, this.tnHaircut, this.tnProductwise, this.tnchkPoa, this.tcExchOperation, this.tcBooktype, this.tcGroupcode, this.tnlosspercentage, this.tnProfitpercentage, this.tnExcludevb, this.tdCashpayindate, this.tdFopayindate, this.tlCategoryclient, this.tnIgnorespan, this.tnClearbalance, this.tnOssalesper, this.tnClearStocks, this.tcFirmFilter, this.tcExchangeFilter, this.tnBalancemargin, this.tnProductgroup, this.tdSpandate, this.tnIgnorePoabenefitflag, ref this.P_Error);
+                    }
                     else {
                         client = ServiceFactory.CreateService1Client();
                         state.mResult = client.LD_AutoScheduler(this.tnEntireexchange, this.tcExchangecode, this.tnEntirebooktype, this.tcBooktypecode, this.tnStartvallan, this.tnEndvallan, this.tdStartdate, this.tdEnddate, this.tcFirmnumber, this.tnIgnorefirmnumber, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcMainstring, this.tcSubstring, this.tnIgnoreexchange, this.tchavingfilter, this.tcTransactiontype, this.tlIgnorebroughtforward, this.tcClientmasterfilter, this.tnIgnoreExtra, this.tcDatastring, this.tdTransactiondate, this.tcDatacriteria, this.tnTotaldays1, this.tnTotaldays2, this.tnTotaldays3, this.tnTotaldays4, this.tnTotaldays5, this.tnTotaldays6, this.tnAmount, this.tcDbfalias, this.tnEntiredate, this.tnEntirebranch, this.tcBranchcode, this.tcSegment, this.tdTodaydate, this.tnSebiturnover, this.tnAdjustrefund, this.cLDParam1, this.cLDParam2, this.tcRkDataString, this.tdAsOnDate, this.tcExchange, this.tbTradeOnsameTerm, this.tcLocalOutPutDirectory, this.tcCalledFrom, this.tcRkBranchCode, this.tcComputerName, this.tcQuerySelection, this.tbTurnOnStrkPrice, this.tbEntireExchange, this.tcScripCode, this.tcSegmentType, this.tcExpiryDate, this.tcStrikePrice, this.tcOptionType, this.tcUserid, this.tcUserpass, this.tcFinancialyear, this.tcOptionName, this.tcOperationType, this.tcFilePath, this.tnCommodity, this.tcStockOutputFilename, this.tcPositionfile, this.tnProductcontrol, this.tnEntirecompanies, this.tdPoadate, this.tlMarginacrosscompanies, this.tlPoastockacrosscompanies, this.tnListboxitem, this.tcSelectedFirmnumber, this.tlIgnoreprodr, this.tcExportdatafor, this.tnIgnoresales, this.tnVarmargin, this.tnDealermaster, this.tnDealerFrontendcode, this.tcVersioncontrol, this.tnRegionsorting, this.tnEntirestock, this.tnTodelbenefit, this.tnHaircut, this.tnProductwise, this.tnchkPoa, this.tcExchOperation, this.tcBooktype, this.tcGroupcode, this.tnlosspercentage, this.tnProfitpercentage, this.tnExcludevb, this.tdCashpayindate, this.tdFopayindate, this.tlCategoryclient, this.tnIgnorespan, this.tnClearbalance, this.tnOssalesper, this.tnClearStocks, this.tcFirmFilter, this.tcExchangeFilter, this.tnBalancemargin, this.tnProductgroup, this.tdSpandate, this.tnIgnorePoabenefitflag, ref this.P_Error);
@@ -94,7 +99,9 @@ namespace FenraTo.ServiceReference1 {
                 // with the exception. Handlers should check Error before they use the date.
                 state.mResult = default(System.DateTime);
                 try {
-                    if (this.Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Owner.TwoTier) {
+                        state.mResult = new BLL.bllService1(this.Owner.CurrentUserObj).GetCorrectDate(this.p_tdTransactiondate, this.tcFirmnumber, this.tcDatastring, this.tcUserid, this.tcUserpass, this.tcFinancialyear);
+                    }
                     else {
                         client = ServiceFactory.CreateService1Client();
                         state.mResult = client.GetCorrectDate(this.p_tdTransactiondate, this.tcFirmnumber, this.tcDatastring, this.tcUserid, this.tcUserpass, this.tcFinancialyear);
@@ -150,7 +157,9 @@ namespace FenraTo.ServiceReference1 {
                 // exception.
                 state.mResult = null;
                 try {
-                    if (this.Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Owner.TwoTier) {
+                        state.mResult = new BLL.bllService1(this.Owner.CurrentUserObj).LD_DebtCrdtSave(this.p_Str, this.tcFirmnumber, this.tcDatastring, this.tcUserid, this.tcUserpass, this.tcFinancialyear, ref this.p_Error);
+                    }
                     else {
                         client = ServiceFactory.CreateService1Client();
                         state.mResult = client.LD_DebtCrdtSave(this.p_Str, this.tcFirmnumber, this.tcDatastring, this.tcUserid, this.tcUserpass, this.tcFinancialyear, ref this.p_Error);
@@ -211,7 +220,9 @@ namespace FenraTo.ServiceReference1 {
                 state._Exception = null;
                 state.mResult = null;
                 try {
-                    if (this.Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Owner.TwoTier) {
+                        state.mResult = new BLL.bllService1(this.Owner.CurrentUserObj).getSettlementmaster(this.tnDatasessionid, this.tnAngleselection, this.tcDatacriteria, this.p_UserName, this.p_Password, this.tcDatastring, this.tcFirmnumber, this.tcFinancialyear, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, ref this.p_Error);
+                    }
                     else {
                         client = ServiceFactory.CreateService1Client();
                         state.mResult = client.getSettlementmaster(this.tnDatasessionid, this.tnAngleselection, this.tcDatacriteria, this.p_UserName, this.p_Password, this.tcDatastring, this.tcFirmnumber, this.tcFinancialyear, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, ref this.p_Error);
@@ -267,7 +278,9 @@ namespace FenraTo.ServiceReference1 {
                 state._Exception = null;
                 state.mResult = null;
                 try {
-                    if (this.Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Owner.TwoTier) {
+                        state.mResult = new BLL.bllService1(this.Owner.CurrentUserObj).getsetupparameters(this.tnDatasessionid, this.tnAngleselection, this.tcDatastring, this.p_UserName, this.p_Password, this.tcFirmnumber, this.tcFinancialyear, ref this.p_Error);
+                    }
                     else {
                         client = ServiceFactory.CreateService1Client();
                         state.mResult = client.getsetupparameters(this.tnDatasessionid, this.tnAngleselection, this.tcDatastring, this.p_UserName, this.p_Password, this.tcFirmnumber, this.tcFinancialyear, ref this.p_Error);
@@ -326,7 +339,24 @@ namespace FenraTo.ServiceReference1 {
                 // loop starts. In that case the event reports null and no partial list.
                 state._Result = null;
                 try {
-                    if (this.Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Owner.TwoTier) {
+                        // In-process mode has no batch call, so the batch is run job by job
+                        // through LD_SetJob. The remote branch sends all lists in one
+                        // LD_SetJob_Coll call instead.
+                        state._Result = new System.Collections.Generic.List<string>();
+                        for (int i = 0; (i < this.tcJobName.Count); i = (i + 1)) {
+                            // A fresh BLL object is built for each job, and each result is
+                            // appended in input order, so result i matches job i. The loop runs to
+                            // tcJobName.Count and indexes every other list by the same i, so each
+                            // list must hold at least that many items. A shorter list throws
+                            // ArgumentOutOfRangeException, which the catch below turns into the
+                            // reported error, and any results already gathered for earlier jobs
+                            // are still passed on. An empty tcJobName gives an empty list, not
+                            // null.
+                            string jobResult = new BLL.bllService1(this.Owner.CurrentUserObj).LD_SetJob(this.tcJobName[i], this.tcJobUrl[i], this.tcStartDate[i], this.tcHour[i], this.tcMinuts[i], this.tcUserid[i], this.tcUserpass[i], this.tcDatastring[i], this.Freq[i]);
+                            state._Result.Add(jobResult);
+                        }
+                    }
                     else {
                         client = ServiceFactory.CreateService1Client();
                         // The lists are sent as they are. Any check on their lengths is left to
@@ -386,7 +416,9 @@ namespace FenraTo.ServiceReference1 {
                 state._Exception = null;
                 state.mResult = null;
                 try {
-                    if (this.Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Owner.TwoTier) {
+                        state.mResult = new BLL.bllService1(this.Owner.CurrentUserObj).LD_SetJob(this.tcJobName, this.tcJobUrl, this.tcStartDate, this.tcHour, this.tcMinuts, this.tcUserid, this.tcUserpass, this.tcDatastring, this.Freq);
+                    }
                     else {
                         client = ServiceFactory.CreateService1Client();
                         state.mResult = client.LD_SetJob(this.tcJobName, this.tcJobUrl, this.tcStartDate, this.tcHour, this.tcMinuts, this.tcUserid, this.tcUserpass, this.tcDatastring, this.Freq);
@@ -437,7 +469,13 @@ namespace FenraTo.ServiceReference1 {
                 state.mResult = string.Empty;
                 state.FOPayindate = string.Empty;
                 try {
-                    if (this.Owner.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.Owner.TwoTier) {
+                        // The in-process call fills both values through ref parameters on the
+                        // state object. The remote call returns the first value and hands back the
+                        // second as an out parameter. Either way both values end up in the same
+                        // two state fields.
+                        new BLL.bllPaymentDeterminationReport(this.Owner.CurrentUserObj).GetDate(this.tdTransactiondate, ref state.mResult, ref state.FOPayindate);
+                    }
                     else {
                         // Each remote run creates its own client from the factory and does not
                         // reuse one held by the owner.

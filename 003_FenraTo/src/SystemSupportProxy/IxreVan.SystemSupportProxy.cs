@@ -22,7 +22,7 @@ namespace FenraTo.SystemSupportProxy {
                            // TwoTier selects the local business layer with the current user's
                            // context. Otherwise a fresh service client is created for every call.
                            if(this.TwoTier)
-				   { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				   mResult = new BLL.BLLInterestCalc(this.CurrentUserObj).getClientList();
 				else
 				{
 					// Each call gets its own client from the factory, so calls running at the same
@@ -60,7 +60,7 @@ namespace FenraTo.SystemSupportProxy {
                 string mResult = null;
                 try{
                            if(this.TwoTier)
-				   { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				   mResult = new BLL.BLLInterestCalc(this.CurrentUserObj).getClientName(lcClientCode);
 				else
 				{
 					SystemSupportServiceClient client1=ServiceFactory.CreateSystemSupportClient();
@@ -94,7 +94,7 @@ namespace FenraTo.SystemSupportProxy {
                            // Both branches take the same arguments in the same order, so the
                            // result has the same shape whichever tier runs.
                            if(this.TwoTier)
-				   { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				   mResult = new BLL.BLLAdhocAmtImp(this.CurrentUserObj).getAdhocDetails(OptionName, tdDate);
 				else
 				{
 					SystemSupportServiceClient client1=ServiceFactory.CreateSystemSupportClient();
@@ -125,7 +125,12 @@ namespace FenraTo.SystemSupportProxy {
                 string mResult = null;
                
                         try{
-                              if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                              if(this.TwoTier){
+							 // The local business call needs a ref string. It starts empty, and
+							 // only the returned string goes into the event args.
+							 string WarningMsg = "";
+							 mResult = new BLL.BLLAdhocAmtImp(this.CurrentUserObj).ImportAdhocFile(tcFileName, OptionName, lcmainfilename, lbStockhold, ref WarningMsg);
+						}
 						else
 						{
 							SystemSupportServiceClient client1=ServiceFactory.CreateSystemSupportClient();
@@ -159,7 +164,10 @@ namespace FenraTo.SystemSupportProxy {
 		// before filling it in.
 		string WarningMsg = string.Empty;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					// The local business call fills the warning through a ref argument.
+					mResult = new BLL.bllImportExchange(this.CurrentUserObj).getExpoDemattrans(_listExpoDem,ref WarningMsg);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -189,7 +197,10 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		string mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+				// The chat message is served by the group, menu, role and user business class.
+				mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).GetChatMessage(tcMessage);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -219,7 +230,9 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					 mResult = new BLL.bllFirmLvlSecurity(this.CurrentUserObj).getMasterLabelidentifier();
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -246,7 +259,10 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		string mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+				// The argument is passed through unchanged to either tier.
+				mResult = new BLL.bllFirmLvlSecurity(this.CurrentUserObj).updateMasterlabel(tcMstLblxmlfile);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -277,7 +293,9 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					 mResult = new BLL.bllDalvezoMenuLevelSecurity(this.CurrentUserObj).getDalvezoMenu();
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -305,7 +323,11 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		string mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					 // The three string arguments keep the same order on both tiers: file name,
+					 // role id, then the same-as user name.
+					 mResult = new BLL.bllDalvezoMenuLevelSecurity(this.CurrentUserObj).UpdateDalvezoMenuSecurity(CfileName,CroleID,cSameAsUserName);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -333,7 +355,11 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					// The local method is named ImportSettleMast while the remote one is
+					// getSettleMastImport. Both receive the same exchange list.
+					mResult = new BLL.bllImportExchange(this.CurrentUserObj).ImportSettleMast(lstExch);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -361,7 +387,11 @@ namespace FenraTo.SystemSupportProxy {
 			System.Exception _Exception = null;
 			string mResult = null;
 			try{
-					if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+					if(this.TwoTier){
+						// This takes no arguments, so what gets deleted depends only on the user
+						// context given to the business class or on the service.
+						mResult = new BLL.bllDeleteDematDetail(this.CurrentUserObj).ExProcDeleteOpeningDet();
+					}
 					else
 					{
 						SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -389,7 +419,11 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					// The terminal update goes through the same import business class as the
+					// settlement import, using the exchange list.
+					mResult = new BLL.bllImportExchange(this.CurrentUserObj).TerminalUpdate(lstExch);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -415,7 +449,9 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					 mResult = new BLL.bllDirectPayout(this.CurrentUserObj).getBranchCode();
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -442,7 +478,9 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					 mResult = new BLL.bllDirectPayout(this.CurrentUserObj).getDirectPayoutddetails(fileName);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -469,7 +507,9 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					 mResult = new BLL.bllDirectPayout(this.CurrentUserObj).getAutobenformula(fileName);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -496,7 +536,11 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		string mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+				// The string returned by the save is reported as is. An empty or null value is not
+				// checked here.
+				mResult = new BLL.bllDirectPayout(this.CurrentUserObj).SaveDirectpayout(fileName);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -523,7 +567,11 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+				 // The parameter object is passed by reference to the local tier, and through WCF
+				 // serialization to the remote one.
+				 mResult = new BLL.bllDirectPayout(this.CurrentUserObj).ExportDirectpayout(param);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -552,7 +600,11 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+				// The local method name is getreportdetails in lower case. The caller's value is
+				// passed through unchanged.
+				mResult = new BLL.bllSendEmail(this.CurrentUserObj).getreportdetails(CalledFrom);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -580,7 +632,9 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+				mResult = new BLL.bllSendEmail(this.CurrentUserObj).getReportwiseBody(RptCode);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -605,7 +659,9 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		string mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+				mResult = new BLL.bllSendEmail(this.CurrentUserObj).SaveMailBody(listreports);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -631,7 +687,10 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					// The three filters are passed in order: branch, family, then client.
+					mResult = new BLL.bllSendEmail(this.CurrentUserObj).getClientdetails(Calledfrom, lcBranchfilter, lcFamilyfilter, lcClientfilter);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();
@@ -656,7 +715,11 @@ namespace FenraTo.SystemSupportProxy {
 		System.Exception _Exception = null;
 		Model.clsZipFile mResult = null;
 		try{
-				if(this.TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+				if(this.TwoTier){
+					// The local tier calls SendDueDateEmail, which returns a DataTable, not a
+					// clsZipFile.
+					System.Data.DataTable dt = new BLL.bllSendEmail(this.CurrentUserObj).SendDueDateEmail(listClients, lcBranchfilter, lcFamilyfilter, lcClientfilter);
+				}
 				else
 				{
 					SystemSupportServiceClient client1 = ServiceFactory.CreateSystemSupportClient();

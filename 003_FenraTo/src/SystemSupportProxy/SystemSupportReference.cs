@@ -15,7 +15,10 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        string lcMessage = string.Empty;
+                        mResult = new BLL.bllClMktRateImp(this.CurrentUserObj).GetImportMktRate(FileName, lcCalledState, null, ref lcMessage);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.GetClMktRateImport(FileName, lcCalledState);
@@ -42,7 +45,9 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 System.Collections.Generic.List<Model.SampleFiles> loSampleFile = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllClMktRateImp(this.CurrentUserObj).getSettlementMaster(tnAngleSelection, tcExchangecode, tcBooktypecode, tnSettlement, tdTranDate, OptionCalled, ref loSampleFile);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.getSettlementmaster_RBIRef(tnAngleSelection, tcExchangecode, tcBooktypecode, tnSettlement, tdTranDate, OptionCalled, out loSampleFile);
@@ -71,7 +76,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Collections.Generic.List<Model.ModSettleExchMast> _clientList = null;
                 bool SaveButton = false;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllAutoTransUpload(this.CurrentUserObj).getSettlementMaster(tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, ref _clientList, ref SaveButton, strRoleName, ref loSampleFiles);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.getSettlementmaster(out _clientList, out SaveButton, out loSampleFiles, tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, strRoleName);
@@ -97,7 +104,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllAutoTransUpload(this.CurrentUserObj).fn_getclientnetrate(icexchcode, icexchangeoperation, icbooktypecode, inproductcode, icclientcode, icinternalclientcode, icscripcode, idtransactiondate, icbuyselltype, inmarketrate, instrikeprice, icinstrumenttype, inquantity);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.fn_getclientnetrate(icexchcode, icexchangeoperation, icbooktypecode, inproductcode, icclientcode, icinternalclientcode, icscripcode, idtransactiondate, icbuyselltype, inmarketrate, instrikeprice, icinstrumenttype, inquantity);
@@ -124,7 +133,9 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 System.Collections.Generic.List<Model.ModAutoUploadResponse> loResponse = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllAutoTransUpload(this.CurrentUserObj).getAuotTrdUpload(FileName, TrnDate, ref loResponse, null);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.GetClAuotTrdUpload(FileName, TrnDate);
@@ -150,7 +161,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 bool mResult = false;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllAutoTransUpload(this.CurrentUserObj).Tradeupload(tcExchangecode, tcBooktypecode, tnVallan, tcTradesxmlfile, tcOperation, tdTransactiondate, tcBooktype, tcMembercode, tlClienttoclient);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.Tradeupload(tcExchangecode, tcBooktypecode, tnVallan, tcTradesxmlfile, tcOperation, tdTransactiondate, tcBooktype, tcMembercode, tlClienttoclient);
@@ -176,7 +189,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllAutoTransUpload(this.CurrentUserObj).fn_getScripName(tcScripcode);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.getScripName(tcScripcode);
@@ -207,7 +222,9 @@ namespace FenraTo.SystemSupportProxy {
                 string lcJavellingLedgerFileName = string.Empty;
                 string FileStatus = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllSydaliaWMSReport(this.CurrentUserObj).SpJavelineexport(ModWMCReport, ref SaveFile, ref lcJavellinSuccessFileName, ref lcJavellingErrorFileName, ref lcJavellingLedgerFileName, ref FileStatus);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.ExportWMSReport(out SaveFile, out lcJavellinSuccessFileName, out lcJavellingErrorFileName, out lcJavellingLedgerFileName, out FileStatus, ModWMCReport);
@@ -233,7 +250,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllImportPcMargin(this.CurrentUserObj).getExchDetails(tdTrandate);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.ExchangeListIntialized(tdTrandate);
@@ -260,7 +279,9 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 string CsvFileName = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllImportPcMargin(this.CurrentUserObj).getGridData(Exchange, Operator, tdTransactiondate, tnAngleSelection, tnApplyreversemargin, ref CsvFileName);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.getGridData(out CsvFileName, Exchange, Operator, tdTransactiondate, tnAngleSelection, tnApplyreversemargin);
@@ -288,7 +309,9 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mcCollatfile = null;
                 Model.clsZipFile mcSpanlevied = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllImportPcMargin(this.CurrentUserObj).SaveImportpcmargin(Exchlist, tcFileName, tdTrandate, ref mcCollatfile, ref mcSpanlevied);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.SavepcMargin(out mcCollatfile, out mcSpanlevied, Exchlist, tcFileName, tdTrandate);
@@ -313,7 +336,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllMarginMoney(this.CurrentUserObj).getExchangefilename(lolist, tdTransactiondate, tcFileType, tcBooktypecode, tcBankcode, tcBankfileformat);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.getExchangefilename(lolist, tdTransactiondate, tcFileType, tcBooktypecode, tcBankcode, tcBankfileformat);
@@ -338,7 +363,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.BLLInterestCalc(this.CurrentUserObj).SaveIntCalc(_Param);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.SaveIntCalc(_Param);
@@ -368,7 +395,9 @@ namespace FenraTo.SystemSupportProxy {
                 string Icexheader = string.Empty;
                 string NmceHeader = string.Empty;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllMarginMoney(this.CurrentUserObj).Margin(tdTransactiondate, tnEntireclients, ref NcdxHeader, ref tcXmlmarginfile, ref Icexheader, ref NmceHeader, loExchGrd);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.Margin(out NcdxHeader, out tcXmlmarginfile, out Icexheader, out NmceHeader, tdTransactiondate, tnEntireclients, loExchGrd);
@@ -394,7 +423,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 bool mResult = false;
                 try {
-                    if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllMarginMoney(this.CurrentUserObj).globalmarginsave(tdTransactiondate, tcXmlmarginfile, tcMarginbreakupXmlfile);
+                    }
                     else {
                         SystemSupportServiceClient loClient = ServiceFactory.CreateSystemSupportClient();
                         mResult = loClient.globalmarginsave(tdTransactiondate, tcXmlmarginfile, tcMarginbreakupXmlfile);

@@ -26,7 +26,9 @@ namespace FenraTo.SystemSupportProxy {
                 result.mDemat = null;
                 result.vXmlFileName = string.Empty;
                 try {
-                    if (awsi.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (awsi.TwoTier) {
+                        result.mResult = new BLL.bllMarginMoney(awsi.CurrentUserObj).globalposmargincalc(tdMarketdate, tnDatasessionid, tcNsefocode, tcMcxcurcode, tcNsecurcode, tcBsefocode, tdIllstartdate, tdTransactiondate, tdFinancedate, tnSettlement, tcBackend, tnBenstocks, tnLasPoastock, tdPoadate, tdBentopooldate, tdBentopoolenddate, tcXmlmarginfile, tnEnablerules, tcFilepath, tnPoamovement, tcMcxfocode, tnEntireclients, tcBsecurcode, tnClearbalance, tnMasterstockposition, tnBentopoolactualcr, tdMtmfinancedate, tcMcxcomexchange, tcNcdexcomexchange, tcNmceexchange, tnApplybouncedebit, tdMargincrdate, ref result.CsvFileName, ref result.mPOAStock, ref result.mCollateralII, ref result.mBentoClient, ref result.mCollateral, ref result.mDemat, ref result.vXmlFileName, tnIgnorespan, tnFamilymargincredit, tnPersonalpoastocks, tnExcludecashmargin, tdMargincr1date, tnNetMtmcredit, tnExcludeSebimtf, tcIcexexchangecode, tdTplus1date, tnApplyCommoditylogic, tcBsecomexchange, tcNsecomexchange, tnIgnorecusaaccount, tcBsecashexchange, tcNsecashexchange, tnPledgeinvocation, tdMtmplus2financedate, tnIncludet1credit, tdTranminus2date, tdTranminus1date, tdTranminus3date, tnFullEarlypayincredit, tnExcludefomargin, tnIgnoremarginbenefit);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.globalposmargincalc(out result.CsvFileName, out result.mPOAStock, out result.mCollateralII, out result.mBentoClient, out result.mCollateral, out result.mDemat, out result.vXmlFileName, tdMarketdate, tnDatasessionid, tcNsefocode, tcMcxcurcode, tcNsecurcode, tcBsefocode, tdIllstartdate, tdTransactiondate, tdFinancedate, tnSettlement, tcBackend, tnBenstocks, tnLasPoastock, tdPoadate, tdBentopooldate, tdBentopoolenddate, tcXmlmarginfile, tnEnablerules, tcFilepath, tnPoamovement, tcMcxfocode, tnEntireclients, tcBsecurcode, tnClearbalance, tnMasterstockposition, tnBentopoolactualcr, tdMtmfinancedate, tcMcxcomexchange, tcNcdexcomexchange, tcNmceexchange, tnApplybouncedebit, tdMargincrdate, tnIgnorespan, tnFamilymargincredit, tnPersonalpoastocks, tnExcludecashmargin, tdMargincr1date, tnNetMtmcredit, tnExcludeSebimtf, tcIcexexchangecode, tdTplus1date, tnApplyCommoditylogic, tcBsecomexchange, tcNsecomexchange, tnIgnorecusaaccount, tcBsecashexchange, tcNsecashexchange, tnPledgeinvocation, tdMtmplus2financedate, tnIncludet1credit, tdTranminus2date, tdTranminus1date, tdTranminus3date, tnFullEarlypayincredit, tnExcludefomargin, tnIgnoremarginbenefit);
@@ -188,7 +190,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllMarginMoney(Client.CurrentUserObj).marginexport(tcMtmrepxmlfile, tcNsefoxmlfile, tcNsecurxmlfile, tcMcxcurxmlfile, tcBsefxmlfile, tcMcxfoxmlfile, tcNsemarginfile, tcNsecurmarginfile, tcMcxcurmarginfile, tcBsefmarginfile, tcNseexchange, tcNsecurexchange, tcMcxcurexchange, tcBsefexchange, tdTransactiondate, tcMcxcapexchange, tcMcxcapmarginfile, tnDatasessionid, tcFilepath, tcBackend, tcBsecurxmlfile, tcBsecurcode, tcBsecurmarginfile, tcMcxcomexchange, tcMcxcommarginfile, tcMcxcomxmlfile, tcNcdexexchange, tcNcdexmarginfile, tcNcdexxmlfile, tcNmceexchange, tcNmceexchangefile, tcNmcexmlfile, NcdxHeader, tcIcexexchange, tcIcexexchangefile, Icexheader, NmceHeader, tnEntireclients, tnSettlement, tnIncludecollformtm, tcNsecomexchange, tcNsecomexchangefile, tcBsecomexchange, tcBsecomexchangefile, tcNsecashexchange, tcNsecashexchangefile, tcBsecashexchange, tcBsecashexchangefile);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.marginexport(tcMtmrepxmlfile, tcNsefoxmlfile, tcNsecurxmlfile, tcMcxcurxmlfile, tcBsefxmlfile, tcMcxfoxmlfile, tcNsemarginfile, tcNsecurmarginfile, tcMcxcurmarginfile, tcBsefmarginfile, tcNseexchange, tcNsecurexchange, tcMcxcurexchange, tcBsefexchange, tdTransactiondate, tcMcxcapexchange, tcMcxcapmarginfile, tnDatasessionid, tcFilepath, tcBackend, tcBsecurxmlfile, tcBsecurcode, tcBsecurmarginfile, tcMcxcomexchange, tcMcxcommarginfile, tcMcxcomxmlfile, tcNcdexexchange, tcNcdexmarginfile, tcNcdexxmlfile, tcNmceexchange, tcNmceexchangefile, tcNmcexmlfile, NcdxHeader, tcIcexexchange, tcIcexexchangefile, Icexheader, NmceHeader, tnEntireclients, tnSettlement, tnIncludecollformtm, tcNsecomexchange, tcNsecomexchangefile, tcBsecomexchange, tcBsecomexchangefile, tcNsecashexchange, tcNsecashexchangefile, tcBsecashexchange, tcBsecashexchangefile);
@@ -237,7 +241,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllMarginMoney(Client.CurrentUserObj).GetExchangeDetails(ldTranDate, OptionName);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.GetExchangeDetails(ldTranDate, OptionName);
@@ -284,7 +290,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllBeneficiaryupload(Client.CurrentUserObj).GetBeneficiarydet(tcXmlfile);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.GetBenupload(tcXmlfile);
@@ -329,7 +337,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllBeneficiaryupload(Client.CurrentUserObj).GetBendpdet();
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.GetBenDPlist();
@@ -378,7 +388,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllBeneficiaryupload(Client.CurrentUserObj).Executebentoclinsert(tcXmlfile, _listExch);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.Execubentoclient(tcXmlfile, _listExch);
@@ -427,7 +439,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllBeneficiaryupload(Client.CurrentUserObj).SaveInvalidBenficRecords(objlstbenup, lcOption);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.SaveInvalidBenfecRec(objlstbenup, lcOption);
@@ -474,7 +488,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllBeneficiaryupload(Client.CurrentUserObj).CheckClientcode(tcClientcode);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.CheckClientCode(tcClientcode);
@@ -519,7 +535,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllBeneficiaryupload(Client.CurrentUserObj).getcompanydetails();
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.GetCompDetails();
@@ -566,7 +584,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllMenuLvlSecurity(Client.CurrentUserObj).getUserDetails(lcRole);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.getUserDetails(lcRole);
@@ -615,7 +635,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllMenuLvlSecurity(Client.CurrentUserObj).getRoleGridDetails(lcRole, OpType);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.getRoleGridDetails(lcRole, OpType);
@@ -684,7 +706,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllMenuLvlSecurity(Client.CurrentUserObj).ExProcMenuLvlSec(RoleList, UserAction, lcUsername, lcPassword, lcConfPassword, lcProfile, icpasswordexpire, iclocked, icadmin, lcResetPass, lcMobile, lcEmailId);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.ExProcMenuLvlSec(RoleList, UserAction, lcUsername, lcPassword, lcConfPassword, lcProfile, icpasswordexpire, iclocked, icadmin, lcResetPass, lcMobile, lcEmailId);
@@ -749,7 +773,9 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllMenuLvlSecurity(Client.CurrentUserObj).UpdateInsertMenus(UserMenu, lcoperatorName, lcFirm, OptionType, tcoptionname, allowclient, allowusr2save, regloginno, regedno, deviceinfo);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.UpdateInsertMenus(UserMenu, lcoperatorName, lcFirm, OptionType, tcoptionname, allowclient, allowusr2save, regloginno, regedno, deviceinfo);
@@ -798,7 +824,9 @@ namespace FenraTo.SystemSupportProxy {
                 result.FilePath = string.Empty;
                 result.FilePathMargPledge = string.Empty;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        result.mResult = new BLL.bllPOABeneficiaryStock(Client.CurrentUserObj).getDPIDdetails(lcOptionName, ref result.FilePath, ref result.FilePathMargPledge);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.getDPIDdetails(out result.FilePath, out result.FilePathMargPledge, lcOptionName);
@@ -888,7 +916,10 @@ namespace FenraTo.SystemSupportProxy {
                 result._Exception = null;
                 result.mResult = null;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (Client.TwoTier) {
+                        output = string.Empty;
+                        result.mResult = new BLL.bllPOABeneficiaryStock(Client.CurrentUserObj).PoaBenimpo(tdValuedate, tcDepository, tcFilename, tcPoacode, strOptionName, strPOAFileType, inignoreholidays, innsdledpm, lccmainfilename, lnPersonalFee, cMarginFileName, tcMailMarginFileName, inintraday, nIgnoreinactive, ref output, inindp37file, nIgnorenonpoa, inIncludesaturday, SpeedECSV, SHCILNSDLPledge);
+                    }
                     else {
                         client = FenraTo.SystemSupportProxy.ServiceFactory.CreateSystemSupportClient();
                         result.mResult = client.PoaBenimpo(tdValuedate, tcDepository, tcFilename, tcPoacode, strOptionName, strPOAFileType, inignoreholidays, innsdledpm, lccmainfilename, lnPersonalFee, cMarginFileName, tcMailMarginFileName, inintraday, nIgnoreinactive, inindp37file, nIgnorenonpoa, inIncludesaturday, SHCILNSDLPledge);

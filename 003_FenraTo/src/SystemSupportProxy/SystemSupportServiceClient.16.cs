@@ -9,7 +9,10 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getGroupDetails(ref RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    } else {
 
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getGroupDetails(out RoleButton);
@@ -33,7 +36,9 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getMenuRoleDetails(tcGroupID);
+                    }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getMenuRoleDetails(tcGroupID);
@@ -56,7 +61,9 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).UpdateInsertGroup(GroupMenuRole, lcGroupID, lcGroupName, lcProfile, lcSoftwareType, UserAction);
+                    }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.UpdateInsertGroup(GroupMenuRole, lcGroupID, lcGroupName, lcProfile, lcSoftwareType, UserAction);
@@ -80,7 +87,10 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 try {
 
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getUserGroupRoleDetails(ref RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    } else {
 
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getUserGroupRoleDetails(out RoleButton);
@@ -106,7 +116,9 @@ namespace FenraTo.SystemSupportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).UserDetailsUpdate(lcUserID, lcUserName, lcDepartment, lcPassExpired, lcPassword, lcGroupID, lcLock, lcBranch, lcPSID, lcEmailID, lcLoginStatus, lcUserIDStatus, ldFromDate, ldToDate, lcProfileName, UserAction, lcFirm, lnMobile, lcDormant, ldDormantdate);
+                    }
                     else
                     {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
@@ -132,7 +144,9 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getUserAprrovDetails();
+                    }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getUserAprrovDetails();
@@ -155,7 +169,9 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).UpdateUserApproval(UserlvlAppro, tcOptionName);
+                    }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.UpdateUserApproval(UserlvlAppro, tcOptionName);
@@ -178,7 +194,9 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getGroupApprovDetails();
+                    }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getGroupApprovDetails();
@@ -201,7 +219,9 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).GetSearchClient(tcfirmfilter, tcFiletrcond, tcBranchFilter, tcSubmainstring);
+                    }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.GetSearchClientforUcc(tcfirmfilter, tcFiletrcond, tcBranchFilter, tcSubmainstring);
@@ -225,7 +245,9 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 try {
 
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).GetFirm();
+                    } else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.GetfirmDet();
                     }
@@ -248,7 +270,9 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 try {
          
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).GetBranch();
+                    } else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.GetBranch();
                     }
@@ -270,7 +294,10 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).GetExchange(ref RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    } else {
 
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.GetExchforUCC(out RoleButton);
@@ -294,7 +321,9 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).ExecuteUccResponce(tcFirmnumber, tcExchOperation, tcResponcefile, tlKraucc);
+                    } else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.UpdateUccresponce(tcFirmnumber, tcExchOperation, tcResponcefile, tlKraucc);
                     }
@@ -316,7 +345,9 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).GetUCCClientlist(tcExchcode, tnCompulsoryBank, tnOnlyUnexportedClients, tnIgnoreInActiveclient, tnExportOnlyPan, tnEntireclient, tcStartClient, tcEndclient, tnentirebranch, tcStartBranch, tcOpeningDatecriteria, tlEntiredate, tlModifiedDate, tdStartdate, tdEnddate, tcfirmnumber, tcExchOperation, tlCashsegment, tlKraucc, tnBulkemailmobile, tnCommodityItemsTradingstatus, tnBulkIncome, tnAccountclosure);
+                    }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getUccClient(tcExchcode, tnCompulsoryBank, tnOnlyUnexportedClients, tnIgnoreInActiveclient, tnExportOnlyPan, tnEntireclient, tcStartClient, tcEndclient, tnentirebranch, tcStartBranch, tcOpeningDatecriteria, tlEntiredate, tlModifiedDate, tdStartdate, tdEnddate, tcfirmnumber, tcExchOperation, tlCashsegment, tlKraucc, tnBulkemailmobile, tnCommodityItemsTradingstatus, tnBulkIncome, tnAccountclosure);
@@ -339,7 +370,9 @@ namespace FenraTo.SystemSupportProxy {
                 Exception _Exception = null;
                 System.Collections.Generic.List<Model.clsZipFile> mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllUccRegistration(this.CurrentUserObj).CreateUCCFile(tcXmlfile, tnSelectiveclient, tnOnlyUnexported, tnOnlyPAN, tnEntireBranch, tcBranchcode, tcStartClient, tcEndClient, tnBatchnumber, tnIgnoreInactivecl, tnCompulsorybank, tnBulkModification, tnClearExportedcl, tncashorderivative, tnonlyModified, tnBankBranch, tdStartdate, tdEnddate, tnBulkEmailmobilemodification, tnUIDUpdation, tnCommodityItemsTradingstatus, tbAPIlink, _mlist, tnBulkIncome, tnAccountclosure, tnBseCustodian);
+                    }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.Excecuteproc(tcXmlfile, tnSelectiveclient, tnOnlyUnexported, tnOnlyPAN, tnEntireBranch, tcBranchcode, tcStartClient, tcEndClient, tnBatchnumber, tnIgnoreInactivecl, tnCompulsorybank, tnBulkModification, tnClearExportedcl, tncashorderivative, tnonlyModified, tnBankBranch, tdStartdate, tdEnddate, tnBulkEmailmobilemodification, tnUIDUpdation, tnCommodityItemsTradingstatus, tbAPIlink, _mlist, tnBulkIncome, tnAccountclosure, tnBseCustodian);
@@ -363,7 +396,10 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 try {
 
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).getProfileDetails(Appru, ref RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
+                    } else {
 
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.getProfileDetails(out RoleButton, Appru);
@@ -389,7 +425,9 @@ namespace FenraTo.SystemSupportProxy {
                 string mResult = null;
                 try {
 
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new BLL.bllGroupMenuRoleUser(this.CurrentUserObj).ProfileDetailsUpdate(lcprofileid, lcfaillogattempt, lcpwdlifetime, lcpwdreusetime, lcpwdreusemax, lcpwdlocktime, lcpwdgracetime, lcapproved, lnminpswlength, lcconcurrentsession, UserAction);
+                    }
                     else {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
                         mResult = client.ProfileDetailsUpdate(lcprofileid, lcfaillogattempt, lcpwdlifetime, lcpwdreusetime, lcpwdreusemax, lcpwdlocktime, lcpwdgracetime, lcapproved, lnminpswlength, lcconcurrentsession, UserAction);
@@ -414,7 +452,9 @@ namespace FenraTo.SystemSupportProxy {
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new BLL.bllPortfolioPosition(this.CurrentUserObj).getExchangeCode();
+                    }
                     else
                     {
                         SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();

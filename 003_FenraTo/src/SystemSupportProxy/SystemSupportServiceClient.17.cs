@@ -66,7 +66,9 @@ namespace FenraTo.SystemSupportProxy {
                     // user. Otherwise the request goes to the remote service. Both branches must
                     // return the same result type, so handlers cannot tell which path served the
                     // call.
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllPortfolioPosition(this.client.CurrentUserObj).Myportfoliotransfer(this.tnTrfsettlement, this.tnOnlyPortclient, this.tcExportcriteria, this.tcExchangecode, this.tcMethod, this.tnInternalcodecompare, this.tlOnlyFile);
+                    }
                     else {
                         // A new service client is created for every request instead of sharing
                         // this client. A shared client could be faulted or busy while other
@@ -132,7 +134,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllGroupMenuRoleUser(this.client.CurrentUserObj).UserReportDeatails(this.ChkDate, this.DtFrom, this.DtTo);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.UserReportDeatails(this.ChkDate, this.DtFrom, this.DtTo);
@@ -177,7 +181,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllGroupMenuRoleUser(this.client.CurrentUserObj).GroupProfileReportDetails();
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.GroupProfileReportDetails();
@@ -223,7 +229,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllGroupMenuRoleUser(this.client.CurrentUserObj).AuditProfileDetails(this.ChkDate, this.DtFrom, this.DtTo);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.AuditProfileDetails(this.ChkDate, this.DtFrom, this.DtTo);
@@ -269,7 +277,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllGroupMenuRoleUser(this.client.CurrentUserObj).UserAuditRepDeatails(this.ChkDate, this.DtFrom, this.DtTo);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.UserAuditRepDeatails(this.ChkDate, this.DtFrom, this.DtTo);
@@ -314,7 +324,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllGroupMenuRoleUser(this.client.CurrentUserObj).GroupAuditRepDetails(this.ChkDate, this.DtFrom, this.DtTo);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.GroupAuditRepDetails(this.ChkDate, this.DtFrom, this.DtTo);
@@ -359,7 +371,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllGroupMenuRoleUser(this.client.CurrentUserObj).UserLoginRepDetails(this.ChkDate, this.DtFrom, this.DtTo);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.UserLoginRepDetails(this.ChkDate, this.DtFrom, this.DtTo);
@@ -412,7 +426,12 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        // Argument order matters here because several neighbouring parameters
+                        // share a type. Swapping two string or int arguments would still compile
+                        // but would send wrong values.
+                        completion.mResult = new BLL.bllClientIdModification(this.client.CurrentUserObj).Clientcodechange(this.tnDatasessionid, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.tcBooktype, this.tcExchangeOperation, this.tcOddlotbooktypecode, this.tcOddlotBooktype, this.tnOddlotSettlement, this.tnIgnoreInstitution, this.tnFamilyinstmovement);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.Clientcodechange(this.tnDatasessionid, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.tcBooktype, this.tcExchangeOperation, this.tcOddlotbooktypecode, this.tcOddlotBooktype, this.tnOddlotSettlement, this.tnIgnoreInstitution, this.tnFamilyinstmovement);
@@ -478,7 +497,11 @@ namespace FenraTo.SystemSupportProxy {
                 // either call throws before setting it, handlers receive this empty string.
                 completion.tcClientcodeFiletoimport = string.Empty;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        // The business layer takes the returned file name as a ref parameter in
+                        // the middle of its argument list.
+                        completion.mResult = new BLL.bllClientIdModification(this.client.CurrentUserObj).Clientcodechangeexport(this.tnDatasessionid, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.tcFilepath, this.tcBooktype, this.tcExchangeOperation, ref completion.tcClientcodeFiletoimport, this.tcOddlotbooktypecode, this.tcOddlotBooktype, this.tnOddlotSettlement, this.tnIgnoreInstitution, this.tnFamilyinstmovement, this.tcClichnXmlfile, this.tcNExchangecode, this.tcNBooktypecode, this.tcNBooktype, this.tnNSettlement, this.tcNOddlotbooktypecode, this.tcNOddlotBooktype, this.tnNOddlotSettlement);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         // The service proxy returns the same file name as an out parameter placed
@@ -547,7 +570,12 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        // This call passes twenty positional arguments. Adjacent strings and ints
+                        // of the same type must stay in the same order as the business-layer
+                        // signature, because a swap would compile without error.
+                        completion.mResult = new BLL.bllClientIdModification(this.client.CurrentUserObj).Cpdeals(this.tnDatasessionid, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.tcTradefile, this.tnTerminalfile, this.tcBooktype, this.tcExchangeOperation, this.tcOddlotbooktypecode, this.tcOddlotBooktype, this.tnOddlotSettlement, this._FormTypeName, this.tnNewformat, this.tcExTradefile, this.tcT1booktypecode, this.tnT1Settlement, this.tcOddlotT1booktypecode, this.tnT1OddlotSettlement, this.tnCPMismatch);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.Cpdeals(this.tnDatasessionid, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.tcTradefile, this.tnTerminalfile, this.tcBooktype, this.tcExchangeOperation, this.tcOddlotbooktypecode, this.tcOddlotBooktype, this.tnOddlotSettlement, this._FormTypeName, this.tnNewformat, this.tcExTradefile, this.tcT1booktypecode, this.tnT1Settlement, this.tcOddlotT1booktypecode, this.tnT1OddlotSettlement, this.tnCPMismatch);
@@ -591,7 +619,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllGroupMenuRoleUser(this.client.CurrentUserObj).UpdatePasswordExpired(this.cConfirmPassword);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.UpdatePasswordExpired(this.cConfirmPassword);
@@ -637,7 +667,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllGroupMenuRoleUser(this.client.CurrentUserObj).GetUserLoginDetails();
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.GetUserLoginDetails();
@@ -679,7 +711,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllGroupMenuRoleUser(this.client.CurrentUserObj).getDisclaimer();
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.getDisclaimer();
@@ -723,7 +757,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllExchangeSpanMargin(this.client.CurrentUserObj).getTransactiondateDetails(this.tdTransactiondate, this.Option);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.getTransactiondateDetails(this.tdTransactiondate, this.Option);
@@ -764,7 +800,13 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        // The business-layer overload takes a message by ref, so a definitely
+                        // assigned local is required to call it. The service call has no such
+                        // parameter.
+                        string message = string.Empty;
+                        completion.mResult = new BLL.bllExchangeSpanMargin(this.client.CurrentUserObj).Importspanexchangemargin(this.lstExchSpn, this.tdTransactiondate, ref message);
+                    }
                     else {
                         // The remote path sends only the list and the date to the service.
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
@@ -809,7 +851,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllExchangeSpanMargin(this.client.CurrentUserObj).OddLotconversion(this.Param);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.OddLotconversion(this.Param);
@@ -850,7 +894,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllExchangeSpanMargin(this.client.CurrentUserObj).SaveOddlotconversion(this.SaveParam, this.FileName);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.SaveOddlotconversion(this.SaveParam, this.FileName);
@@ -899,7 +945,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (this.client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.client.TwoTier) {
+                        completion.mResult = new BLL.bllImportExchange(this.client.CurrentUserObj).getImportExchangeTransdate(this.tdTransactiondate, this.OptionName);
+                    }
                     else {
                         SystemSupportServiceClient proxy = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = proxy.getImportExchangeTransdate(this.tdTransactiondate, this.OptionName);

@@ -30,7 +30,7 @@ namespace FenraTo.SystemSupportProxy {
                     // A failure in either the local or the remote branch is caught and handed to
                     // the event as Error instead of being thrown to the caller. When that happens,
                     // mResult stays null.
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new global::BLL.bllImportExchange(CurrentUserObj).ImportExchange(lstExch, OptionName, out string stErrorMsg); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.ImportExchange(lstExch, OptionName); };
                 } catch (System.Exception e) { _Exception = e; }
                 // The completion is queued as a second dispatcher item, so handlers run after the
@@ -67,7 +67,7 @@ namespace FenraTo.SystemSupportProxy {
                 // non-null Error.
                 System.Collections.Generic.List<Model.ModSettleExchMast> _clientList = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllImportExchange(CurrentUserObj).getCloseOutTranDate(tdTransactiondate, OptionName, out _clientList); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.getCloseOutTranDate(out _clientList, tdTransactiondate, OptionName); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -95,7 +95,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 System.Collections.Generic.List<Model.clsZipFile> mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllImportExchange(CurrentUserObj).focloseout(_listFoclose, Dtransaction); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.focloseout(_listFoclose, Dtransaction); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -126,7 +126,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllMasterFileTransmission(CurrentUserObj).GetMasterFileTransmissionUpdate(vMasterFileTransmissionPara); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.GetMasterFileTransmissionUpdate(vMasterFileTransmissionPara); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -153,7 +153,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllOperaoterwiseProfileSetting(CurrentUserObj).getOperatorWiseProfileSetting(); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.GetOperatorWiseProfileSettings(); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -171,7 +171,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllOperaoterwiseProfileSetting(CurrentUserObj).SaveOperatorWiseProfileSetting(param); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.SaveOperatorWiseProfileSetting(param); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -197,7 +197,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new global::BLL.bllOperaoterwiseProfileSetting(CurrentUserObj).getProCliDtls(tcMainstring); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.getProCliDtls(tcMainstring); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -211,7 +211,7 @@ namespace FenraTo.SystemSupportProxy {
         /// operation. The two are kept in step only through this mapping.
         /// </summary>
         public string ServiceGetdatLandevex(System.DateTime startdate, System.DateTime enddate, string option) {
-            if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+            if (TwoTier) return new BLL.bllDalbedor(CurrentUserObj).bllGetData(startdate, enddate, option);
             SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
             return client.ServiceGetdatLandevex(startdate, enddate, option);
         }
@@ -225,7 +225,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllDalbedor(CurrentUserObj).bllGetData(startdate, enddate, option); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.ServiceGetdatLandevex(startdate, enddate, option); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -251,7 +251,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new global::BLL.bllMutualTradesUpload(CurrentUserObj).getExchangeBooktypeDetails(); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.getExchangeBooktypeDetail(); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -269,7 +269,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new global::BLL.bllMutualTradesUpload(CurrentUserObj).getMutualTrades(tcFirmnumber, _objSelectionDetail, ldTransactiondate, tcImportFile, tcRedmptionFile, lnProvisiontrade, lnallotmenttrade); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.getMutualTrades(tcFirmnumber, _objSelectionDetail, ldTransactiondate, tcImportFile, tcRedmptionFile, lnProvisiontrade, lnallotmenttrade); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -286,7 +286,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new global::BLL.BLLPaymentImport(CurrentUserObj).getRecReqMIS(_RecMIS); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.getRecReqMIS(_RecMIS); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -304,7 +304,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllImportExchange(CurrentUserObj).ImportIlliquid(lstExch, OptionName, dtTransaction, out string stErrorMsg);}
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.ImportIlliquid(lstExch, OptionName, dtTransaction); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -321,7 +321,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllImportExchange(CurrentUserObj).ImportBenTransction(tdTransDate, lstExch); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.ImportBenTransction(tdTransDate, lstExch); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -338,7 +338,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new global::BLL.bllImportExchange(CurrentUserObj).GetExchangeDetails(OptionName); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.GetExchDet(OptionName); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -356,7 +356,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllImportExchange(CurrentUserObj).ImportNavDetails(lstExch, OptionName, out string stErrorMsg);}
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.ImportNavDetails(lstExch, OptionName); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -373,7 +373,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllImportExchange(CurrentUserObj).ImportExposureMargin(lstExch, tdTransactiondate, OptionName); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.ImportExposureMargin(lstExch, tdTransactiondate, OptionName); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -390,7 +390,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.bllImportExchange(CurrentUserObj).prodCodeUpdate(lcExch, lcGroupCode, lcVallan, lcOperation, lcNewFile, lnFileType, OptionName, lcmainfilename, lcGroupName, tdTranDate); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.prodCodeUpdate(lcExch, lcGroupCode, lcVallan, lcOperation, lcNewFile, lnFileType, OptionName, lcmainfilename, lcGroupName, tdTranDate); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -407,7 +407,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new global::BLL.bllImportExchange(CurrentUserObj).BFTrans(Exch, GroupCode, Vallan, PrevSett, nMethodType, UseIntCode); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.BFTrans(Exch, GroupCode, Vallan, PrevSett, nMethodType, UseIntCode); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -424,7 +424,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.BLLDematBal(CurrentUserObj).getDematBal(Exch, grCode, startDate, UseIntCode); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.getDematBal(Exch, grCode, startDate, UseIntCode); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -441,7 +441,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.BLLFinBalances(CurrentUserObj).getFinBal(AccCode, startDate, UseIntCode); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.getFinBal(AccCode, startDate, UseIntCode); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {
@@ -458,7 +458,7 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) { mResult = new BLL.BLLUnRecoEntries(CurrentUserObj).UnRecoEntries(VoucherSer); }
                     else { SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient(); mResult = client.UnRecoEntries(VoucherSer); };
                 } catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate {

@@ -51,7 +51,9 @@ namespace FenraTo.SystemSupportProxy {
                 try {
                     // TwoTier runs the business logic in-process with the current user; otherwise
                     // the same request goes to the remote service.
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.BLLSEBIMTFPos(client.CurrentUserObj).getProdDesc();
+                    }
                     else {
                         // A new service client is created for every request rather than reusing
                         // this instance.
@@ -98,7 +100,12 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The in-process path writes its second output into
+                        // client.RoleButtonArrey, a field of the shared client rather than of this
+                        // request.
+                        completion.mResult = new BLL.BLLSEBIMTFPos(client.CurrentUserObj).getScriptCode(tcOptionType, tdtransdate, out client.RoleButtonArrey);
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         // The remote proxy takes the same inputs but writes its second output into
@@ -148,7 +155,11 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The argument order here must match both the business-logic method and
+                        // the proxy method, since both take the same positional list.
+                        completion.mResult = new BLL.BLLSEBIMTFPos(client.CurrentUserObj).SEBIMTFPos(Exch, GrCode, grName, Settlement, SaudaDate, FileName, prodCode, ScriptCode, tcOperation);
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.SEBIMTFPos(Exch, GrCode, grName, Settlement, SaudaDate, FileName, prodCode, ScriptCode, tcOperation);
@@ -188,7 +199,11 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // Margin details come from the demat balance business class in the
+                        // in-process path.
+                        completion.mResult = new BLL.BLLDematBal(client.CurrentUserObj).getMarginDetails(FileName, tcBooktype);
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.getMarginDetails(FileName, tcBooktype);
@@ -225,7 +240,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.BLLCollateralDet(client.CurrentUserObj).CollateralDet();
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.CollateralDet();
@@ -261,7 +278,12 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The in-process method is getExchange on the client fund business class,
+                        // while the remote operation is named getExchMaster; both feed the same
+                        // event.
+                        completion.mResult = new BLL.BLLClientFundRep(client.CurrentUserObj).getExchange();
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.getExchMaster();
@@ -308,7 +330,10 @@ namespace FenraTo.SystemSupportProxy {
                 completion.cMemberCode = string.Empty;
                 completion.datPath = string.Empty;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The in-process method takes its out parameters last.
+                        completion.mResult = new BLL.BLLClientFundRep(client.CurrentUserObj).getClientFund(tcExch, dtStartDate, dtEndDate, tnFileGen, tcFileName, tnIgnoreFO, tnLedgerBal, out completion.cMemberCode, out completion.datPath);
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         // The proxy method takes the two out parameters first and the inputs after
@@ -353,7 +378,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.BLLClientFundRep(client.CurrentUserObj).CreateDAT(lstFileName, lstFileData);
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.CreateDAT(lstFileName, lstFileData);
@@ -390,7 +417,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.BLLClientFundRep(client.CurrentUserObj).CreateZip(arr);
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.CreateZip(arr);
@@ -426,7 +455,11 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The in-process method is getExchange on the active and inactive client
+                        // class; the remote operation is getExchForActInAct.
+                        completion.mResult = new BLL.BLLActiveInactiveClient(client.CurrentUserObj).getExchange();
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.getExchForActInAct();
@@ -462,7 +495,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.BLLActiveInactiveClient(client.CurrentUserObj).getActInactClient();
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.getActInactClient();
@@ -499,7 +534,12 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // In-process this calls CreateZip on the active and inactive client class;
+                        // remotely the operation is CreateZipForActInact, distinct from the client
+                        // fund CreateZip.
+                        completion.mResult = new BLL.BLLActiveInactiveClient(client.CurrentUserObj).CreateZip(lstFileName);
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.CreateZipForActInact(lstFileName);
@@ -553,7 +593,10 @@ namespace FenraTo.SystemSupportProxy {
                 // assigning it.
                 completion.lcOutFile = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // The out parameter comes last for the business class.
+                        completion.mResult = new BLL.bllUccRegistration(client.CurrentUserObj).CreateKraUccfile(lstFirm, tcxmlfilename, tcExportType, tnClientSelection, tnOnlyUnexported, tnEntireBranch, tcBranchcode, tcStartClient, tcEndClient, tnIgnoreInactivecl, tnonlyModified, tlKra, tlFatca, tcClientCategory, out completion.lcOutFile);
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         // The proxy expects the out parameter first, followed by the same inputs
@@ -645,7 +688,13 @@ namespace FenraTo.SystemSupportProxy {
                 completion.GstIntDet = null;
                 completion.JvImport = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // In the in-process call the out parameters sit in the middle of the list:
+                        // vFileDetail after tcBlockomgeo, GstIntDet and JvImport after
+                        // tcIncomeIntoffsetaccount. Adding or moving a parameter needs care with
+                        // each position.
+                        completion.mResult = new BLL.BLLInterestCalc(client.CurrentUserObj).InterestCalc(dtJournal, dtStartDate, dtEndDate, lnInterestAmt, lcSeriesCode, lcAccountCode, lnEntireBranch, lcBranchCode, lnSetOffExch, lcExchCode, lnExcludeDerivative, lnEntireFirm, lcFirmNum, lnSetOffCashAcc, lnEntireProduct, lnProductCode, lnCreditInterest, lcNarr1, lcNarr2, lcNarr3, lcNarr4, lnIgnoreFamily, lnFileGen, lnProductInterest, lcProductString, lnInterestFreq, lnIgnoreInactive, lnclearbalance, lnIgnoreMutualfund, tcBlockomgeo, out completion.vFileDetail, tccgstaccount, tcsgstaccount, tcigstaccount, tcugstaccount, tnapplygst, tcProductcode, tcClientFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcServicestate, tcIncomeIntoffsetaccount, out completion.GstIntDet, out completion.JvImport, tnreceiptonrealized, tnMarkettype, tnUsePaymentstop);
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         // The proxy takes all three out parameters first, then the inputs in the
@@ -688,7 +737,11 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        // As with getScriptCode, the in-process path writes its extra output into
+                        // client.RoleButtonArrey.
+                        completion.mResult = new BLL.BLLInterestCalc(client.CurrentUserObj).getDetails(out client.RoleButtonArrey);
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         // The remote path writes its extra output into client.RoleButton on the
@@ -728,7 +781,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.BLLInterestCalc(client.CurrentUserObj).getIntCalcFirm();
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.getIntCalcFirm();
@@ -764,7 +819,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.BLLInterestCalc(client.CurrentUserObj).getIntCalcBranch();
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.getIntCalcBranch();
@@ -800,7 +857,9 @@ namespace FenraTo.SystemSupportProxy {
                 completion._Exception = null;
                 completion.mResult = null;
                 try {
-                    if (client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (client.TwoTier) {
+                        completion.mResult = new BLL.BLLInterestCalc(client.CurrentUserObj).getIntCalcProduct();
+                    }
                     else {
                         SystemSupportProxy.SystemSupportServiceClient Service = ServiceFactory.CreateSystemSupportClient();
                         completion.mResult = Service.getIntCalcProduct();

@@ -29,7 +29,9 @@ namespace FenraTo.SystemSupportProxy
                     // system-support client. Both paths must return the same shape, because the
                     // event args do not say which path was taken.
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new bllSendEmail(CurrentUserObj).getClientFiltereddetails(lcBranchfilter, lcFamilyfilter, lcClientfilter, listClients);
+                    }
                     else
                     {
                         // A new remote client is created for every call rather than shared.
@@ -66,7 +68,12 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The upload goes through the e-mail business class in this process, so
+                        // tcSourcefile is resolved on this machine. On the remote path the same
+                        // string is sent to the server.
+                        mResult = new bllSendEmail(CurrentUserObj).Serverfileupload(tcSourcefile, tcFilename,param);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -94,7 +101,11 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The client code narrows the report to one client. Its value is forwarded
+                        // unchanged and is not checked here.
+                        mResult = new bllFirmLvlSecurity(CurrentUserObj).getInternetTradingvolume(tnEntiredates, tdStartdate, tdEnddate, tcExchangefilter,tnStrikepriceplusprem, tcClientCode);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -126,7 +137,10 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local method takes the output type as a trailing ref argument.
+                        mResult = new bllFirmLvlSecurity(CurrentUserObj).getDosInternetTradingvolume(tnEntiredates, tdStartdate, tdEnddate, tcExchangefilter, tnFileType, tncopies, tcfilename, tnStrikepriceplusprem, ref p_OutputType);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -157,7 +171,11 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local method name differs from the remote operation name. Renaming
+                        // either one must keep this mapping intact.
+                        mResult = new bllImportExchange(CurrentUserObj).GetCALTATRAContract(lstCALTATRAContract);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -184,7 +202,11 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // tnTrandatechk is forwarded as an int flag next to the date range. Its
+                        // meaning is set by the business layer.
+                        mResult = new bllImportExchange(CurrentUserObj).FileImpExpstat(tnTrandatechk, tdStartdate, tdEnddate);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -213,7 +235,11 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Notional demat export and CTCL export both go through the direct-payout
+                        // business class.
+                        mResult = new bllDirectPayout(CurrentUserObj).ExportNotionalDemat(param);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -241,7 +267,9 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new bllDirectPayout(CurrentUserObj).CtclExport(tcExchange, tcOperation, tnchkSuccessflag);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -269,7 +297,11 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // This takes no inputs. Only CurrentUserObj and the chosen path affect
+                        // what is returned.
+                        mResult = new bllCreateNewFinancialYear(CurrentUserObj).GetCreateNewFinancialYear();
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -299,7 +331,12 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The connection test is served by the financial-year business class, not
+                        // a separate connection class. The credentials go unchanged to whichever
+                        // path runs.
+                        mResult = new bllCreateNewFinancialYear(CurrentUserObj).GetTestConnection(vUserName, vPassword, vServiceName);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -327,7 +364,11 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The list is handed over as-is. On the remote path it is serialised, so
+                        // later changes to it by the caller do not reach the server.
+                        mResult = new bllCreateNewFinancialYear(CurrentUserObj).SetNewFinancialYear(vFile);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -357,7 +398,9 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        mResult = new bllSystemConfigure(CurrentUserObj).SetSystemConfiguration(vSystemConfigure);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -386,7 +429,12 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local method is spelled getSEBIMTFDetails while the remote one is
+                        // getSebiMTFDetails. Both take the same twenty-two arguments in the same
+                        // order, and any change must be made on both sides.
+                        mResult = new bllNBFCValuation(CurrentUserObj).getSEBIMTFDetails(tnProductcode, tcProducttype, tdTransactiondate, tcExchangecode, tcBooktypecode, tnSettlement, tcSecExchangecode, tcSecBooktypecode, tnSecSettlement, tcBuyExchangecode, tcBuyBooktypecode, tnBuySettlement, tcSecBuyExchangecode, tcSecBuyBooktypecode, tnSecBuySettlement, tnIgnorePrevioustrades, tdPreviousdate, tnPartialsquareoff, tcT1Booktypecode, tnT1Settlement, tcT1SqBooktypecode, tnT1SqSettlement);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -418,7 +466,12 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The same positional argument list is passed on both paths. A misplaced
+                        // argument of the same type, such as two of the int flags, would compile
+                        // but send wrong values.
+                        mResult = new bllNBFCValuation(CurrentUserObj).ExportSEBIMTFDetails(tnProductcode, tcProducttype, tdTransactiondate, tcOperation, tcXmlFilename, tnTotalfundsrequired, tcBuyExchangecode, tcBuyBooktypecode, tnBuySettlement, tcSecOperation, tcBuySecExchangecode, tcBuySecBooktypecode, tnBuySecSettlement, tdMarketdate, tnApplyelmrate, tnNewformat, tdFinancedate, ref loGrid, tdFinanceplusdate, tnIncluderepledgestocks, tnActualLedgermethod, tcSqExchangecode, tcSqBooktypecode, tnSqSettlement, tnIgnorePrevioustrades, tdPreviousdate, tnPartialsquareoff, tnUseAgreementnumber, tcT1Booktypecode, tnT1Settlement, tcT1SqBooktypecode, tnT1SqSettlement);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -446,7 +499,11 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The product master is read through the same NBFC valuation class that
+                        // serves the MTF calls.
+                        mResult = new bllNBFCValuation(CurrentUserObj).getProductMaster();
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -474,7 +531,11 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The operator and option type are forwarded unchanged. An empty or null
+                        // value is left to the business layer or the service to handle.
+                        mResult = new bllOperatorWiseSecurity(CurrentUserObj).getOperatorWiseSecurity(Coperator, OptionType);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -502,7 +563,11 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The local method is getOperatorWiseDetail (singular) and the remote one
+                        // is getOperatorWiseDetails.
+                        mResult = new bllOperatorWiseSecurity(CurrentUserObj).getOperatorWiseDetail(OptionType);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();
@@ -530,7 +595,12 @@ namespace FenraTo.SystemSupportProxy
                 try
                 {
                     if (TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // Locally the save is SaveOperatorWiseSecurity, while remotely it is
+                        // SaveOperatorWiseDetail. Both receive a file name and option type and
+                        // return a string.
+                        mResult = new bllOperatorWiseSecurity(CurrentUserObj).SaveOperatorWiseSecurity(tcFilename, OptionType);
+                    }
                     else
                     {
                         var service = ServiceFactory.CreateSystemSupportClient();

@@ -19,7 +19,9 @@ namespace FenraTo.SystemSupportProxy {
                     // user. Otherwise the same call goes through a service client from
                     // ServiceFactory. Both branches must pass identical arguments so the result
                     // does not depend on the deployment mode.
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllImportExchange(this.CurrentUserObj).ImportPoolTransction(tdTransDate, lstExch);
+                    }
                     else {
                         // Each call gets a client of its own from the factory, so concurrent async
                         // calls do not share one channel.
@@ -66,7 +68,13 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        // The business call also returns a message through an out parameter. The
+                        // message is not forwarded, so callers see only the zip result in either
+                        // mode.
+                        string cMessage = string.Empty;
+                        mResult = new BLL.bllDelSebiPayout(this.CurrentUserObj).GetSebiMtfdata(tcExchange, tcfilename, tcOperation, out cMessage);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.GetSebiMtfdata(tcExchange, tcfilename, tcOperation);
@@ -101,7 +109,12 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        // The in-process call and the remote call in the else branch take the same
+                        // list in the same order. Keep them in step when adding or reordering
+                        // parameters.
+                        mResult = new BLL.bllDematDetails(this.CurrentUserObj).Payoutupload(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcPayinpayoutsettlementfilter, tcExCashsettlementfilter, tcSource, tcDematdetails, tcFilename, tcFileDirectory, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdLedgerupto, tdTransactiondate, tdTransactionplus2date, tdBuyindate, tcPayoutallocation, tcNodeliverysettlementfilter, tnNextsalesdeliveryfirst, tnTilldateholding, tdHoldingupto, tnGrossPayin, DeleteDP89, tnSettlementtype, tcIgnorePayinpayoutsettlementfilter, tnDp57enabled, tnMultidp, tcOddlotBooktypecode, tnOddlotSettlement, tnAdjustPledgeqty, tdPledgedate, tcMainFilename);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.Payoutupload(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcPayinpayoutsettlementfilter, tcExCashsettlementfilter, tcSource, tcDematdetails, tcFilename, tcFileDirectory, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdLedgerupto, tdTransactiondate, tdTransactionplus2date, tdBuyindate, tcPayoutallocation, tcNodeliverysettlementfilter, tnNextsalesdeliveryfirst, tnTilldateholding, tdHoldingupto, tnGrossPayin, DeleteDP89, tnSettlementtype, tcIgnorePayinpayoutsettlementfilter, tnDp57enabled, tnMultidp, tcOddlotBooktypecode, tnOddlotSettlement, tnAdjustPledgeqty, tdPledgedate, tcMainFilename);
@@ -136,7 +149,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.ModDematDetails mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllDematDetails(this.CurrentUserObj).getClientmasterdetails(tcExchangecode, tcClientcode, tnProductcode, tcDepository, tdLedgerupto);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.getClientmasterdetails(tcExchangecode, tcClientcode, tnProductcode, tcDepository, tdLedgerupto);
@@ -169,7 +184,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllDematDetails(this.CurrentUserObj).getClientlisttable(tcMainfilter);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.getClientlisttable(tcMainfilter);
@@ -202,7 +219,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllDematDetails(this.CurrentUserObj).SavePayoutupload(tcSource, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdTransactiondate, tcPayoutxmlfile, tnHoldalwaysclear, tdPayoutdate, tcDematdetails, tdDeliveryoutdate, tlDirectupload, tnBlockrecord);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.SavePayoutupload(tcSource, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdTransactiondate, tcPayoutxmlfile, tnHoldalwaysclear, tdPayoutdate, tcDematdetails, tdDeliveryoutdate, tlDirectupload, tnBlockrecord);
@@ -236,7 +255,10 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        // Arguments must match the remote call below one for one.
+                        mResult = new BLL.bllDematDetails(this.CurrentUserObj).DirectPayoutupload(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcPayinpayoutsettlementfilter, tcExCashsettlementfilter, tcDematdetails, tcFilename, tcFileDirectory, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdLedgerupto, tcNodeliverysettlementfilter, tcExchangeOperation, tdNextSettleDate, tnSettlementtype, tcMainFilename, tdTransactiondate);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.DirectPayoutupload(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcPayinpayoutsettlementfilter, tcExCashsettlementfilter, tcDematdetails, tcFilename, tcFileDirectory, tcExchangecode, tcBooktypecode, tnSettlement, tcDepository, tdLedgerupto, tcNodeliverysettlementfilter, tcExchangeOperation, tdNextSettleDate, tnSettlementtype, tcMainFilename, tdTransactiondate);
@@ -268,7 +290,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllMenuLvlSecurity(this.CurrentUserObj).UpdateTilesThm(_Param);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.UpdateTilesThm(_Param);
@@ -307,7 +331,12 @@ namespace FenraTo.SystemSupportProxy {
                 byte[] vWallpaper = null;
                 byte[] MyLogo = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        // Out arguments from the business layer are written straight into the
+                        // captured locals. The same holds for the remote client in the else
+                        // branch.
+                        mResult = new BLL.bllMenuLvlSecurity(this.CurrentUserObj).getBackImgColr(out mBackground, out mForeground, out vWallpaper, out MyLogo);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.getBackImgColr(out mBackground, out mForeground, out vWallpaper, out MyLogo);
@@ -345,7 +374,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllExchangeSpanMargin(this.CurrentUserObj).FrrNowVarmargin(tdIlliquiddate, tcScripmasterfile, tcBsebhavcopycsvfile);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.FrrNowVarmargin(tdIlliquiddate, tcScripmasterfile, tcBsebhavcopycsvfile);
@@ -378,7 +409,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllExchangeSpanMargin(this.CurrentUserObj).SaveFrrNowVarmargin(tdTransct, tcSaveFile);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.SaveFrrNowVarmargin(tdTransct, tcSaveFile);
@@ -410,7 +443,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllMenuLvlSecurity(this.CurrentUserObj).getMenuDetaila(tilemasterForm);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.getMenuDetaila(tilemasterForm);
@@ -441,7 +476,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllMenuLvlSecurity(this.CurrentUserObj).UpdateMenusTiles(tcXmlfile);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.UpdateMenusTiles(tcXmlfile);
@@ -509,7 +546,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllResetSession(this.CurrentUserObj).GetDetail();
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.GetDetail();
@@ -541,7 +580,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 string mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllResetSession(this.CurrentUserObj).saveResetSession(tcOperator);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.saveResetSession(tcOperator);
@@ -574,7 +615,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllAutoTransUpload(this.CurrentUserObj).UpdateClientNameWithNetRate(cFileName, cOldClientCode, cNewClientCode, cExchCode, cExchangeOperation, cBooktypeCode, dTransactionDate);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.UpdateClientNameWithNetRate(cFileName, cOldClientCode, cNewClientCode, cExchCode, cExchangeOperation, cBooktypeCode, dTransactionDate);
@@ -606,7 +649,9 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier == true) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (this.TwoTier == true) {
+                        mResult = new BLL.bllAutoTransUpload(this.CurrentUserObj).AtSystemSupportSetting(settingoptions, FtpPath, Email, SeverMapPath, WCFDuplexService, WCFService, AppDependencies, PortNo);
+                    }
                     else {
                         SystemSupportServiceClient clientService = ServiceFactory.CreateSystemSupportClient();
                         mResult = clientService.AtSystemSupportSetting(settingoptions, FtpPath, Email, SeverMapPath, WCFDuplexService, WCFService, AppDependencies, PortNo);

@@ -20,7 +20,10 @@ namespace FenraTo.SystemSupportProxy {
                     // TwoTier runs the business layer in process with the current user. Otherwise
                     // the call goes through a new WCF client from ServiceFactory. Both paths yield
                     // the same result type, so the completed event does not show which one ran.
-                    if (TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }else{
+                    if (TwoTier){
+                        var _bllObj = new FenraTo.BLL.bllCheckSettingOption(CurrentUserObj);
+                    mResult = _bllObj.getCheckSettingOptions(settingoptions, FtpPath, Email, SeverMapPath, WCFDuplexService, WCFService, AppDependencies, PortNo);
+                    }else{
                         _proxy = ServiceFactory.CreateSystemSupportClient();
                         mResult = _proxy.getCheckSettingOptions(settingoptions, FtpPath, Email, SeverMapPath, WCFDuplexService, WCFService, AppDependencies, PortNo);
                     }
@@ -48,7 +51,10 @@ namespace FenraTo.SystemSupportProxy {
                 // value. The remote path overwrites it through out.
                 string WarningMsg = string.Empty;
                 try{
-                    if (TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }else{
+                    if (TwoTier){
+                        var _bllObj = new FenraTo.BLL.bllImportExchange(CurrentUserObj);
+                    mResult = _bllObj.getPledgeSetup(_listExpoDem, OptionName, ref WarningMsg);
+                    }else{
                         _proxy = ServiceFactory.CreateSystemSupportClient();
                         // The service contract puts the warning first as an out parameter, while
                         // the business layer takes it last by ref.
@@ -76,7 +82,10 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try{
-                    if (TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }else{
+                    if (TwoTier){
+                        var _bllObj = new FenraTo.BLL.bllAppWebConfig(CurrentUserObj);
+                        mResult = _bllObj.GetAppWebConfig(nSoftwareType, cKey);
+                    }else{
                         _proxy = ServiceFactory.CreateSystemSupportClient();
                         mResult = _proxy.GetAppWebConfig(nSoftwareType, cKey);
                     }
@@ -101,7 +110,10 @@ namespace FenraTo.SystemSupportProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 try{
-                    if (TwoTier){ throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }else{
+                    if (TwoTier){
+                        var _bllObj = new FenraTo.BLL.bllAppWebConfig(CurrentUserObj);
+                        mResult = _bllObj.SetAppWebConfig(UpdateDataSource);
+                    }else{
                         _proxy = ServiceFactory.CreateSystemSupportClient();
                         mResult = _proxy.SetAppWebConfig(UpdateDataSource);
                     }

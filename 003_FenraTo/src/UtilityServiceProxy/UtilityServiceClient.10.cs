@@ -28,7 +28,12 @@ namespace FenraTo.UtilityServiceProxy {
                     // call goes to the remote utility service, and both paths must give the same
                     // two outputs.
                     if (this.TwoTier)
-                    { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    {
+                        // The business-logic overload also fills dataModelCollection and iList by
+                        // reference. Those lists are discarded here, so only mResult and
+                        // vSingleFile reach the caller.
+                        mResult= new BLL.bllFTPostionExport(this.CurrentUserObj). SEBIMTFposition(vParam,ref dataModelCollection,ref iList, ref vSingleFile);
+                    }
                     else
                     {
                         // A new service client is created for each call, so concurrent jobs do not

@@ -24,7 +24,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Model.clsZipFile vFileDetail = null;
 
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new LD.BLL.blldpc9fileconversion(CurrentUserObj).getDpc9file(mlistdpc9, ref tcdpc9file, ref vFileDetail);
+                    }
                     else {
                         var TestClient_ = ServiceFactory.CreateUtilityServiceClient();
                         mResult = TestClient_.Getdpc9file( out tcdpc9file, out vFileDetail, mlistdpc9);
@@ -52,7 +54,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Model.clsZipFile mResult = null;
                 var tcExportPaths = string.Empty;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                    if (TwoTier) {
+                        mResult = new LD.BLL.bllFTDealerMasterExport(CurrentUserObj).Export(tnEntireclients, tcClientcode, tnIgnoreInternetclients, tnTimeselection, tdStartdate, tdEnddate, tcFilepath, tcFilename, tdTodaydate, tnExportactiveclients, tnMapclientacrossdealers, tcExportdatafor, tcFirmfilter, tnCntDealermapping, tnIgnoreprovider, tnDealerHomapping, OptionTyp, tnOnlyFileexport, tcVersionnumber, tnOnlymodified, tncodefilter, out tcExportPaths);
+                    }
                     else {
                         var TestClient_ = ServiceFactory.CreateUtilityServiceClient();
                         mResult = TestClient_.Export( out tcExportPaths, 

@@ -35,7 +35,9 @@ namespace FenraTo.UtilityServiceProxy {
                 // TwoTier picks the path. When true, the BLL object is built with CurrentUserObj
                 // and runs in this process. When false, a fresh service client from ServiceFactory
                 // makes the call.
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllPrePrintedCommonContract(this.CurrentUserObj).SaveContractNSDXSetup(lst, lstExch, lstBranch, isMergeContractSetting);
+                }
                 else
                 {
                     // A new client is created for every call and is never closed or disposed here.
@@ -78,7 +80,9 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllPrePrintedCommonContract(this.CurrentUserObj).SaveContractCALTATRASetup(lst, lstExch, lstBranch, isMergeContractSetting);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -110,7 +114,9 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllPrePrintedCommonContract(this.CurrentUserObj).getBranchCode();
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -142,7 +148,9 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllPrePrintedBillSetup(this.CurrentUserObj).getBranchCode();
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -170,7 +178,9 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllPrePrintedBillSetup(this.CurrentUserObj).getBranchCodeCash();
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -202,7 +212,9 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllPrePrintedBillSetup(this.CurrentUserObj).getBillSetup(tcExchCode, tcBranchCode, OptionType);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -234,7 +246,9 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllPrePrintedBillSetup(this.CurrentUserObj).SaveBillSetup(lst, lstExch, lstBranch, isGlobalSetting);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -262,7 +276,9 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllPrePrintedBillSetup(this.CurrentUserObj).SaveBillSetupCash(lst, lstExch, lstBranch, isGlobalSetting);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -297,7 +313,12 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    // The local BLL takes the list by ref, as its eighth argument, with tcSegment
+                    // last. The remote proxy takes it as an out parameter in first position. The
+                    // argument order differs between the two paths.
+                    mResult = new BLL.bllNSEBooktypetransfer(this.CurrentUserObj).TransferNSEbooktype(tcFilename, tcExch, tcExchOperation, tnCorporateaction, OptionName, tcBooktype, dtTrans, ref lstBSEScripDet, tcSegment);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -332,7 +353,9 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllNSEBooktypetransfer(this.CurrentUserObj).BseNseScripcreation(tcBSEFilename, tcNSEfilename, OptionName, dtTransDate, tcBseNsecombinefile);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -363,7 +386,9 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllDeleteDematDetail(this.CurrentUserObj).getLockDetail(tdFrom, tdTo, Optionname);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -396,7 +421,9 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllDeleteDematDetail(this.CurrentUserObj).updateLockUnlock(tcLockUnlockfile, chkDinCrit, dtCBRec, dtCBPay, DtJouEntry);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -429,7 +456,11 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    // Because p_Error is a parameter, the ref update only affects this method's
+                    // copy. The caller sees the update only through the event args.
+                    mResult = new BLL.bllImportHairCut(this.CurrentUserObj).getMemberShipCode(tcExchange, ref p_Error);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -457,7 +488,9 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllMilesSoftwareExport(this.CurrentUserObj).getPortfolioProduct();
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -490,7 +523,12 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile _FileExport = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    // On the local path, _FileExport is passed by ref in the tenth position, after
+                    // tnTerminalExport. On the remote path it is an out parameter in first
+                    // position. Keep both argument orders when changing the signature.
+                    mResult = new BLL.bllMilesSoftwareExport(this.CurrentUserObj).getPortfolioexport(tdStartDate, tdEndDate, tcClientFilter, tcSegment, tnAngleSelection, ShowDataGrid, tnEntireProduct, tcProduct, tnTerminalExport, ref _FileExport, tnOnlynbfc, tnEntirebranch, tcBranchfilter);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -522,7 +560,9 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllMilesSoftwareExport(this.CurrentUserObj).getClientListTable(_Angleselection, _Ordercriteria, _MainString, _tcFirmFilter, tnOnlynbfc);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -550,7 +590,9 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllMaxPosLmt(this.CurrentUserObj).TransferMaxPosLmt(tcFileName, tcFirm);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -582,7 +624,9 @@ namespace FenraTo.UtilityServiceProxy {
             Model.clsZipFile mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.BLLOutSourceStatic(this.CurrentUserObj).GetFirm();
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -614,7 +658,9 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                    mResult = new BLL.bllDelSebiPayout(this.CurrentUserObj).InsertSebiPayout(listSeb);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();
@@ -646,7 +692,9 @@ namespace FenraTo.UtilityServiceProxy {
             string mResult = null;
             Exception _Exception = null;
             try {
-                if (this.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                if (this.TwoTier) {
+                            mResult = new BLL.bllInterestRate(this.CurrentUserObj).UpdateInterestRate(tcFilename);
+                }
                 else
                 {
                     UtilityServiceClient _IUtilityServiceChannel = ServiceFactory.CreateUtilityServiceClient();

@@ -55,7 +55,9 @@ namespace FenraTo.UtilityServiceProxy {
                     // client from ServiceFactory sends the same arguments to the remote service.
                     // Both branches must give the same result type so that handlers do not depend
                     // on the mode.
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).CompanyIssueDetails(lstCompIssueDet, tcExchangeCode, tcMainfilename, lnFilesize);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.CompanyIssueDetails(lstCompIssueDet, tcExchangeCode, tcMainfilename, lnFilesize);
                     }
@@ -105,7 +107,12 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        // The local business method and the proxy method here start with a
+                        // lower-case letter, unlike the event args class. Callers must use the
+                        // name as written.
+                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).companyIssueSizeforNSE(tcfilename, tcExchangeCode, lcMainfilename, lnFilesize);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.companyIssueSizeforNSE(tcfilename, tcExchangeCode, lcMainfilename, lnFilesize);
                     }
@@ -141,7 +148,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).FOGetExchList();
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.FOGetExchList();
                     }
@@ -179,7 +188,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).GetFOContractMultiplier(tcfilename, tcExchangecode);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetFOContractMultiplier(tcfilename, tcExchangecode);
                     }
@@ -217,7 +228,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).UpdateFirmName(tcoldfirmname, tcnewfirmname);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.UpdateFirmName(tcoldfirmname, tcnewfirmname);
                     }
@@ -259,7 +272,13 @@ namespace FenraTo.UtilityServiceProxy {
                     // reference. The returned sequence and the array are each copied into new
                     // lists, so mResult and RoleButton are lists that are separate from the arrays
                     // the business layer handed back.
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new System.Collections.Generic.List<string>(new BLL.bllDelSebiPayout(Client.CurrentUserObj).RoleCheck(ref Client.RoleButtonArrey, tcOptionType));
+                        // RoleButton has to be set after RoleCheck returns, because
+                        // RoleButtonArrey is only filled by that call. If RoleCheck throws, this
+                        // line is skipped and RoleButton keeps its earlier value.
+                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         // In remote mode the proxy writes RoleButton directly through its out
                         // parameter, with no separate array step.
@@ -301,7 +320,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllDelSebiPayout(Client.CurrentUserObj).GetClientAnnexure(tcExchange);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetClientAnnexure(tcExchange);
                     }
@@ -336,7 +357,9 @@ namespace FenraTo.UtilityServiceProxy {
                     // This call and SaveRakshakDetails use the bllRakshakAct business class rather
                     // than bllDelSebiPayout. The remote path still goes through the same utility
                     // service.
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllRakshakAct(Client.CurrentUserObj).getFirmDetails();
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.getFirmDetails();
                     }
@@ -371,7 +394,9 @@ namespace FenraTo.UtilityServiceProxy {
                 try {
                     // The list is handed to the business layer or the service as is. An empty or
                     // null list is not checked here.
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllRakshakAct(Client.CurrentUserObj).SaveRakshakDetails(lstRakshak);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.SaveRakshakDetails(lstRakshak);
                     }
@@ -414,7 +439,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllNSEBooktypetransfer(Client.CurrentUserObj).GetObreTroLienDetails(tcFilename, OptionName, dtTrans, tcpledgeedpid, tcpledgeedpcode, lnclearingtype);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetObreTroLienDetails(tcFilename, OptionName, dtTrans, tcpledgeedpid, tcpledgeedpcode, lnclearingtype);
                     }
@@ -458,7 +485,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllNSEBooktypetransfer(Client.CurrentUserObj).GetAutoStrikemodification(tdTransactiondate, tcExistingpositionfile, tcAdjustedpositionfile, tcSymbol, tcExchangecode, tcBooktypecode, tnSettlement, tcParentbroker);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetAutoStrikemodification(tdTransactiondate, tcExistingpositionfile, tcAdjustedpositionfile, tcSymbol, tcExchangecode, tcBooktypecode, tnSettlement, tcParentbroker);
                     }
@@ -510,7 +539,12 @@ namespace FenraTo.UtilityServiceProxy {
                 completion.tcFileName = string.Empty;
                 completion.opdate = default(System.DateTime);
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        // The local method takes the file name and operation date by ref near the
+                        // end of its parameter list. The proxy takes them as out parameters at the
+                        // front. Both write straight into the completion fields.
+                        completion.mResult = new BLL.bllNSEBooktypetransfer(Client.CurrentUserObj).NseAuctionFileTransfer(tcExchangecode, tcBooktypecode, tnSettlement, tcAuctionfile, tcReportfile, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, tnPenaltyamount, tnCsvfile, tnFtpfileselection, tnSttcharges, ref completion.tcFileName, ref completion.opdate, tnAddDollar, tcFobgfile);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.NseAuctionFileTransfer(out completion.tcFileName, out completion.opdate, tcExchangecode, tcBooktypecode, tnSettlement, tcAuctionfile, tcReportfile, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, tnPenaltyamount, tnCsvfile, tnFtpfileselection, tnSttcharges, tnAddDollar, tcFobgfile);
                     }
@@ -566,7 +600,11 @@ namespace FenraTo.UtilityServiceProxy {
                 completion.tcFileName = string.Empty;
                 completion.opdate = default(System.DateTime);
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        // Unlike the NSE transfer, the BSE signatures pass the operation date
+                        // before the file name on both the local and the remote path.
+                        completion.mResult = new BLL.bllNSEBooktypetransfer(Client.CurrentUserObj).BseAuctionFileTransfer(tcExchangecode, tcBooktypecode, tnSettlement, tcAuctionfile, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, tnSelfAuction, tnAutobreakup, tnChargeServicetax, tnAspermarkup, tnAddDollar, ref completion.opdate, ref completion.tcFileName);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.BseAuctionFileTransfer(out completion.opdate, out completion.tcFileName, tcExchangecode, tcBooktypecode, tnSettlement, tcAuctionfile, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, tnSelfAuction, tnAutobreakup, tnChargeServicetax, tnAspermarkup, tnAddDollar);
                     }
@@ -609,7 +647,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllImportHairCut(Client.CurrentUserObj).ReversePaymentdet(tcPaymentfile);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.getReversepaymentdet(tcPaymentfile);
                     }
@@ -662,7 +702,9 @@ namespace FenraTo.UtilityServiceProxy {
                     // receipt dates and two sets of four narration lines each. The local method
                     // Exportpaymentreverse and the proxy ExportReversepayment must keep the same
                     // parameter order.
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllImportHairCut(Client.CurrentUserObj).Exportpaymentreverse(tcPaymentfile, tcDebitAc, tcJvseriescode, tcReceiptseriescode, tdTransactiondate, tdJvdate, tcJvnarrationcode, tcJvnarration1, tcJvnarration2, tcJvnarration3, tcJvnarration4, tdRecdate, tcRecNarrationcode, tcRecnarration1, tcRecnarration2, tcRecnarration3, tcRecnarration4);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.ExportReversepayment(tcPaymentfile, tcDebitAc, tcJvseriescode, tcReceiptseriescode, tdTransactiondate, tdJvdate, tcJvnarrationcode, tcJvnarration1, tcJvnarration2, tcJvnarration3, tcJvnarration4, tdRecdate, tcRecNarrationcode, tcRecnarration1, tcRecnarration2, tcRecnarration3, tcRecnarration4);
                     }
@@ -697,7 +739,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllImportHairCut(Client.CurrentUserObj).GetMasterDetails();
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetMasterdet();
                     }
@@ -734,7 +778,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllImportHairCut(Client.CurrentUserObj).UpdateReversalPayReq(tcPaymentreversal);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.Updatereversalpayreq(tcPaymentreversal);
                     }
@@ -771,7 +817,9 @@ namespace FenraTo.UtilityServiceProxy {
                 Completion completion = new Completion();
                 completion.Call = this;
                 try {
-                    if (Client.TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (Client.TwoTier) {
+                        completion.mResult = new BLL.bllFTDealerMasterExport(Client.CurrentUserObj).GetDealerclmapping(mMappingParamSC);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         completion.mResult = client.GetDealerclmapping(mMappingParamSC);
                     }

@@ -34,7 +34,7 @@ namespace FenraTo.UtilityServiceProxy
                     // the remote service. Both paths must fill the same locals so the completed
                     // event looks the same either way.
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllUnregisteredSubBrok(CurrentUserObj) { }.SaveUnRegisteredSubBrok(tdStartdate, tdEndDate, tnDatasessionid, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcOffsetaccount, ref tcOutputfile, tnProductcode, tcProducttype, tcBackend, tcXmlFilename, ref SaveFile);
                     else
                     {
                         // A new service client is created for every call and is not shared between
@@ -73,7 +73,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllBankRecFile(CurrentUserObj) { }.GetDetails();
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -105,7 +105,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllBankRecFile(CurrentUserObj) { }.GetBankReceiptData(tcImportfile, tnAngleselection, obj, ref lcErrorfile, ref loReversalfile);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -137,7 +137,7 @@ namespace FenraTo.UtilityServiceProxy
                     // This runs through the book type transfer business class, even though the
                     // client method is named for the license act.
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllNSEBooktypetransfer(CurrentUserObj) { }.AddLicenseAct(lcFileName, tcOption);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -164,7 +164,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllChequeDishonour(CurrentUserObj) { }.GetManualSpanJVDet(tcExchange, ldStartDate, ldEndDate, OptionName, tcSeriescode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcSpecialjv, tcOffsetaccount, tnOnlyothershort);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -194,7 +194,7 @@ namespace FenraTo.UtilityServiceProxy
                     // The XML file name is a ref parameter here and an out parameter in the remote
                     // call. Both paths leave it in lcXmlFileName.
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllChequeDishonour(CurrentUserObj) { }.GetClientPldgeDetails(tdTransdate, tdMarketdate, tnExchangepledge, ref lcXmlFileName);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -224,7 +224,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllChequeDishonour(CurrentUserObj) { }.ExportExcPledgeScrip(tdTransactiondate, tcXmlFile, tcExchangecode, tcOperation, ref path);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -251,7 +251,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllDelSebiPayout(CurrentUserObj) { }.getSeriesMaster();
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -279,7 +279,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllDelSebiPayout(CurrentUserObj) { }.GetFundsTransferDet(tcFiletouse, tnchkClientbocode, tcFilepath, tcPySeriescode, tcPySeriestag, tcReSeriescode, tcReSeriestag, tcJvSeriescode, tcJvSeriestag, dtTransactiondate, tcExchange, tnPurpose);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -307,7 +307,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllDelSebiPayout(CurrentUserObj) { }.GetGstDetails(tcExchange, tdTransDate, tdStartDate, tdEndDate, tcoptionType);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -335,7 +335,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllScsigstexport(CurrentUserObj) { }.getscsigstexp(tdStarddate, tdEnddate);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -362,7 +362,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllScsigstexport(CurrentUserObj) { }.getClientAdhocDtls(tdStarddate, tdEnddate);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -391,7 +391,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllRcptEntMvmt(CurrentUserObj) { }.getReceiptEntryMovement(vClientCode, ref vFileName);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -420,7 +420,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllRcptEntMvmt(CurrentUserObj) { }.setReceiptEntryMovement(vReceiptSpanXmlFile, vClientCode);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -448,7 +448,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllMaxPosLmt(CurrentUserObj) { }.FTMobileTrading(_Ftmobiletrading, tcFirmfilter, ref lozip, tnEntiredate, tdStartdate, tdEnddate, tcVersioncontrol, tnConverttoonline, tnOnlymodified);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -475,7 +475,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllmutualfundSM(CurrentUserObj) { }.ipofileexp(tdStartdate, tdEnddate);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -503,7 +503,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllPrintingcharges(CurrentUserObj) { }.getpaymentrecpt(tcClientcode, tdEnddate, ref vFileName);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -531,7 +531,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllPrintingcharges(CurrentUserObj) { }.getDivReconcilation(tcClientcode, tdUptoDate);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();
@@ -558,7 +558,7 @@ namespace FenraTo.UtilityServiceProxy
                 try
                 {
                     if (TwoTier)
-                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                        mResult = new BLL.bllmutualfundSM(CurrentUserObj) { }.physicalflag(tcFilename, tcMainFilename);
                     else
                     {
                         var rVal = ServiceFactory.CreateUtilityServiceClient();

@@ -21,7 +21,9 @@ namespace FenraTo.UtilityServiceProxy {
                     // In two-tier mode the business layer runs in this process as the current
                     // user, and no service call is made. Otherwise the same operation goes through
                     // a fresh service client.
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.BLLClientMasterExport(CurrentUserObj).dealer2fapsw(tdStartdate, tdEnddate, tnOnlyactiveclient, ref tcdealerfile, tcVersionnumber, tlOmnesysfile, tcfilename);
+                    } else {
                         // A new client is made for each call and is not closed here.
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         // The proxy exposes the file as an out parameter, while the in-process
@@ -61,7 +63,11 @@ namespace FenraTo.UtilityServiceProxy {
                 string vFileName = string.Empty;
                 string tcRecfile = string.Empty;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        // The two output names are passed by ref here and by out to the proxy.
+                        // Either way they land in the same locals.
+                        mResult = new BLL.bllPrintingcharges(CurrentUserObj).updatepaymententries(tcxmlfilename, tcJvseriescode, tcDebitac, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tdJvdate, tcReceiptseriescode, tcbankcode, tcChequenumber, ref vFileName, ref tcRecfile);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         mResult = client.updatepaymententries(tcxmlfilename, tcJvseriescode, tcDebitac, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tdJvdate, tcReceiptseriescode, tcbankcode, tcChequenumber, out vFileName, out tcRecfile);
                     }
@@ -91,7 +97,9 @@ namespace FenraTo.UtilityServiceProxy {
                 try {
                     // Both branches produce the same string, so handlers don't need to know which
                     // mode ran.
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        mResult = new BLL.BLLDormantAcc(CurrentUserObj).UpdateDormantAcc(tcDormantAccfile, tldormant, tcRemark);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         mResult = client.UpdateDormantAcc(tcDormantAccfile, tldormant, tcRemark);
                     }
@@ -119,7 +127,12 @@ namespace FenraTo.UtilityServiceProxy {
                 // Must be definitely assigned before it is passed by ref to the in-process call.
                 Rectfile = null;
                 try {
-                    if (TwoTier) { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); } else {
+                    if (TwoTier) {
+                        // The in-process call takes the file third, by ref. The proxy takes it
+                        // first, as out. A maintainer reordering arguments must keep each branch
+                        // matched to its own signature.
+                        mResult = new BLL.bllMaxPosLmt(CurrentUserObj).Offlinenettoonline(_Ftmobiletrading, tcFirmfilter, ref Rectfile, tnEntiredate, tdStartdate, tdEnddate, tcVersioncontrol, tnConverttoonline, tnOnlymodified, tcTempid, tcFilename, tcTempid2, tcTempid3);
+                    } else {
                         UtilityServiceClient client = ServiceFactory.CreateUtilityServiceClient();
                         mResult = client.Offlinenettoonline(out Rectfile, _Ftmobiletrading, tcFirmfilter, tnEntiredate, tdStartdate, tdEnddate, tcVersioncontrol, tnConverttoonline, tnOnlymodified, tcTempid, tcFilename, tcTempid2, tcTempid3);
                     }

@@ -450,7 +450,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).getbllClientAddMarView(vRecordnumber, AllRecords, out vCount);
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._GetClScriptAddMarginCompleted != null))
@@ -479,7 +488,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).getClientAddMarGrid(ClientCode, FirmDetails);
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._GetClScriptAddMarginGridCompleted != null))
@@ -509,7 +527,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).getbllClientAddMarginSearch(vRecordnumber, tcSubString, ViewState, out vCount);
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._GetClientScriptMarginSearchCompleted != null))
@@ -539,7 +566,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).getbllEquateInstrumentCode();
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._GetEquateInstrumentIDCompleted != null))
@@ -568,7 +604,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).clScAdditionalMarginSave(lcFileUploadName, cUserState);
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._getclScAddiMarginSaveCompleted != null))
@@ -599,7 +644,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.bllClientScripAdditionalMargin(CurrentUserObj).getClientCheck(tcTermcode);
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
                 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._getclientTermCodeCompleted != null))
@@ -629,7 +683,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.BLLValtetoScheduler().InsertEquateSpanfiledetails(fileName, ExchangeCode);
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._InsertEquateSpanfiledetailsCompleted != null))
@@ -659,7 +722,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.BLLValtetoScheduler(CurrentUserObj).getScheduledJobLog();
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._getScheduledJobLogCompleted != null))
@@ -689,7 +761,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.BLLValtetoScheduler(CurrentUserObj).InsertJobDetails(fileName, isDelete, naspuniqueid);
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._InsertJobDetailsCompleted != null))
@@ -719,7 +800,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.BLLValtetoScheduler(CurrentUserObj).GetFinishJobDetails(jobFor);
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._GetFinishJobDetailsCompleted != null))
@@ -749,7 +839,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.BLLValtetoScheduler(CurrentUserObj).getOnlineOfflineData();
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._getOnlineOfflineDataCompleted != null))
@@ -779,7 +878,16 @@ namespace FenraTo.iTradeProxy {
                     }
                 }
                 else
-                { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
+                {
+                    try
+                    {
+                        toGridValNew = new BLL.BLLValtetoScheduler(CurrentUserObj).getjobs(jobFor);
+                    }
+                    catch (Exception _ex)
+                    {
+                        _Exception = _ex;
+                    }
+                }
 
                 Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                     if ((this._getjobsCompleted != null))
