@@ -1,11 +1,7 @@
 using TalteTra;
-using TalteTra.MessageParser.Model;
-using TalteTra.Reporting;
-using TalteTra.Reporting.BOReport;
-using TalteTra.Report_Interface;
+using Model;
 using FenraTo;
 using FenraTo.MasterProxy;
-using Model;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -18,7 +14,6 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Printing;
 using AppControls;
 using Xceed.Wpf.Toolkit;
-using AppControls.Base_Report;
 using FenraTo.AddonProxy;
 using System.ServiceModel;
 

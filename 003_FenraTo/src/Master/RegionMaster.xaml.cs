@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using Model.Master;
+using Model;
 using System.Reflection;
 using System.ServiceModel;
 using System.Windows;

@@ -25,13 +25,11 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Grid.Serialization;
 
-using TalteTra;
 using FenraTo.Common;
 using FenraTo.CustomControl;
 using FenraTo.ClientMaster;
 using FenraTo.ClientMaster.Helper;
 using FenraTo.MasterProxy;
-using FenraTo.GlobalSetupProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.MISReports;
 
@@ -41,8 +39,6 @@ using MessageBoxResult = DevExpress.Xpf.Core.MessageBoxResult;
 using Model;
 using FenraTo.LDErrorWriter;
 using DevExpress.XtraReports.UI;
-using FenraTo.Web.Reports.Master;
-using AppControls;
 using FenraTo.Master;
 using FenraTo.AddonProxy;
 

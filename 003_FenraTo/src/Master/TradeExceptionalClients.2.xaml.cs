@@ -15,12 +15,9 @@ using DevExpress.XtraReports.UI;
 
 #region Windows to Control Namespaces
 
-using System.Windows.Controls;
 using DevExpress.Xpf.Docking;
-using ServiceHelper;
 using System.Reflection;
 using System.ComponentModel;
-using System.Windows.Markup;
 using System.Windows.Threading;
 
 #endregion Windows to Control Namespaces
@@ -29,25 +26,15 @@ using System.Windows.Threading;
 
 using AppControls;
 using System.IO;
-using LDRichTextBox;
-using SolvoRa.Validations;
 using System.Diagnostics;
 
 #endregion Application Namespaces
 
 #region ServiceClient Namespaces
 
-using LDAddon.ServiceClient.Master;
-using LDMain.AddonseviceProxy;
 using FenraTo.MasterProxy;
 using Model;
-using SolvoRa.Report;
 using System.Runtime.Serialization.Formatters.Binary;
-using LD.Framework.Interface;
-using LD.Framework;
-using LDReportRunner;
-using LD.POCO;
-using TalteTra.Doc;
 
 #endregion ServiceClient Namespaces
 
@@ -142,7 +129,7 @@ namespace FenraTo.Master
             }
             catch (Exception ex)
             {
-                LDMain.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

@@ -11,8 +11,6 @@
     using Model;
     using System.Linq;
     using TalteTra;
-    using LD.Methods;
-    using LDMain.ServicePublishFactory;
     using AppControls;
 #endregion
 

@@ -18,29 +18,21 @@ using DevExpress.Xpf.Printing;
 using DevExpress.Printing.Core;
 using System.Windows.Forms;
 using DevExpress.Xpf.Grid;
-using LDMain.Reporting.Master;
 
 
 using DevExpress.Xpf.RichEdit;
 using FenraTo.MasterProxy;
-using WELVAVEX.Model;
+using Model;
 using TalteTra;
 using FenraTo.SystemSupportProxy;
 using System.ComponentModel;
 using System.Windows.Threading;
-using LDMain.Beussent;
-using WELVAVEX.Enum;
-using FenraTo.Master.MarginProcesses;
 using DevExpress.Pdf;
-using SolvoRa.Report.Libraries.CustomandOthers;
 using DevExpress.Xpf.DocumentViewer;
 using DevExpress.Xpf.Printing.RibbonFactoryForActions;
 using System.Reflection;
-using SolvoRa.Report.Libraries.CustomandOthers.AddonReports;
-using LDMain.Beussent.XPSViewer;
 using DevExpress.Xpf.Charts;
 using DevExpress.Xpf.Charts.Native;
-using LDMain.Reporting.Libraries;
 using DevExpress.Xpf.PdfViewer;
 using DevExpress.Mvvm.Native;
 using DevExpress.Xpf.Layout.Core;
@@ -49,40 +41,17 @@ using DevExpress.Office.Import.OpenXml;
 
 using DevExpress.Xpf.Grid.HierarchyPresenter;
 using DevExpress.Xpf.DataPager;
-using FenraTo.Master.HD;
-using WELVAVEX.Model.FinVision;
-using WELVAVEX.Model.NonFO;
-using WELVAVEX.Model.Colendar;
-using TalteTra.Enum;
-using FenraTo.Master.Services;
 using DevExpress.Xpf.Grid.ConditionalAppearance;
-using SolvoRa.Report.Libraries.CustomandOthers.Exchange.DerivativesClearing.FODerivativesClearing;
-using LDMain.BSEProxy;
 using System.Data;
 using FenraTo.AddonProxy;
-using SolvoRa.Report.Libraries.CustomandOthers.AddonReports.CardAcknowledge;
 using System.Windows.Markup;
 
 using System.Windows.Media.Effects;
-using ExportToFtp;
-using ExportToFtp.FTPServiceReference;
-using LDMain.Genius;
-using Model;
-using Model.Genius;
-using LDMain.RMSFTPServer;
 using static FenraTo.Master.TradeAndOtherProcess;
 using System.ServiceModel.Security.Tokens;
 using System.Security.Claims;
 using System.Runtime.Remoting.Messaging;
 using System.Windows.Media.TextFormatting;
-using WELVAVEX.Enum.FIWizard;
-using LDMain.POAConfigurationMasterProxy;
-using SolvoRa.Report.Libraries.CustomandOthers.Exchange.CommodityClearing.CCOtherNormalReports.CCMigrationReports;
-using Model.AccountingCore;
-using LDMain.DigioDetails;
-using LDMain.CentraliseMasterProxy;
-using FenraTo.Master.ClientWarning;
-using FenraTo.Master.StatutoryDetails.Service;
 
 namespace FenraTo.Master
 {

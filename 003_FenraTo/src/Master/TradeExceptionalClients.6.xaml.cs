@@ -1,6 +1,5 @@
 using AppControls;
 using DevExpress.Xpf.Grid;
-using FenraTo.ChartHelper;
 using FenraTo.LDErrorWriter;
 using FenraTo.SystemSupportProxy;
 using Model;

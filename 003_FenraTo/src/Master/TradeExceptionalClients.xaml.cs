@@ -1,14 +1,10 @@
 using AppControls;
 using TalteTra;
-using LDAddon.bll;
-using SolvoRa.MasterBusiness;
-using SolvoRa.Report;
 using FenraTo.AddonProxy;
 using FenraTo.ClientMaster.Helper;
 using FenraTo.CustomControl;
 using FenraTo.MasterProxy;
 using FenraTo.MISReportProxy;
-using LDMain.Report;
 using FenraTo.SystemSupportProxy;
 using FenraTo.UtilityServiceProxy;
 using Microsoft.Win32;

@@ -2,9 +2,7 @@ using AppControls;
 using DevExpress.Xpf.Grid;
 using TalteTra;
 using LD;
-using AldeRia.bll;
 using FenraTo;
-using FenraTo.BaseMaster;
 using FenraTo.CustomControl;
 using Model;
 

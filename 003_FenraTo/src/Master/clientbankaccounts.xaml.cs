@@ -4,8 +4,6 @@ using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
 using AppControls;
-using SolvoRa.Model_classes;
-using FenraTo.CommonServices;
 using FenraTo.LDErrorWriter;
 using Model;
 using FenraTo.MasterProxy;

@@ -14,7 +14,6 @@ using FenraTo;
 using FenraTo.MasterProxy;
 using System.Data;
 using FenraTo.ClientMaster.Helper;
-using SolvoRa.Report;
 using TalteTra;
 using System.Windows.Threading;
 using DevExpress.Xpf.Editors;

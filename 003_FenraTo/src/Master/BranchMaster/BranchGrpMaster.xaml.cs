@@ -20,7 +20,6 @@ using AppControls;
 using DevExpress.Xpf.Editors.Settings;
 using FenraTo.MasterProxy;
 using TalteTra;
-using LD.Model;
 
 namespace FenraTo.Master.BranchMaster
 {

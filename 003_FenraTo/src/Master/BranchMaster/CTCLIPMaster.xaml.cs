@@ -5,13 +5,11 @@ using System.ServiceModel;
 using System.Windows;
 using System.Windows.Controls;
 using AppControls;
-using AldeRia.bll.ReportSource;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using TalteTra;
 using FenraTo.MasterProxy;
 using FenraTo.AddonProxy;
-using AldeRia.bll.Provider;
 using Model;
 using System.Windows.Markup;
 

@@ -18,11 +18,9 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Grid;
-using FenraTo.Web.Reports;
 using FenraTo.MasterProxy;
 using DevExpress.XtraReports.UI;
 using FenraTo.ReportDataProxy;
-using TalteTra.CompressData;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Mvvm.POCO;
 

@@ -17,7 +17,6 @@ using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
-using FenraTo.Web.Reports;
 using Model;
 
 namespace FenraTo.Master.BrokerageMaster

@@ -18,7 +18,6 @@ using FenraTo;
 using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
-using LDMain.Web.Reports;
 using FenraTo.ReportDataProxy;
 
 namespace FenraTo.Master.BrokerageMaster

@@ -26,8 +26,6 @@ using DevExpress.Data;
 
 using AppControls;
 using Model;
-using LDAddon;
-using SolvoRa.common;
 using FenraTo;
 using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
@@ -35,7 +33,6 @@ using TalteTra;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.AddonProxy;
-using LDMain.Web.Reports;
 #endregion
 
 
@@ -1916,7 +1913,7 @@ namespace FenraTo.Master.BrokerageMaster
                         // columns to be left out of the workbook.
                         string strnotincludecolumn = "BROKNAME|BROKDEFAULT|";
                         string noDataHeaderImage = "Cyan|Yellow|";
-                        string lcstatus = TalteTra.ExportToExcel.ExportDataGrid((DevExpress.Xpf.Grid.GridControl)mSearchBox.GridControl, lcOptionType == "NORMAL" ? "DeliveryBrokerage" : "DeliveryDeviceBrokerage", lcOptionType == "NORMAL" ? "DeliveryBrokerage" : "DeliveryDeviceBrokerage", lcTitle, CurrentCompany.Telnofen, strnotincludecolumn, noDataHeaderImage, SolvoRa.common.AppResources.XLVersion, 0);
+                        string lcstatus = TalteTra.ExportToExcel.ExportDataGrid((DevExpress.Xpf.Grid.GridControl)mSearchBox.GridControl, lcOptionType == "NORMAL" ? "DeliveryBrokerage" : "DeliveryDeviceBrokerage", lcOptionType == "NORMAL" ? "DeliveryBrokerage" : "DeliveryDeviceBrokerage", lcTitle, CurrentCompany.Telnofen, strnotincludecolumn, noDataHeaderImage, FenraTo.AppResources.XLVersion, 0);
                         }
                     }
                 }

@@ -8,8 +8,6 @@ using System.Windows.Input;
 using System.Linq;
 using FenraTo.ReportDataProxy;
 using System.Data;
-using LDMain.Web;
-using LDMain.Web.Reports;
 using System.Collections.ObjectModel;
 using FenraTo.CustomControl;
 using TalteTra;

@@ -15,7 +15,6 @@ using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
 using DevExpress.Xpf.Printing;
 using TalteTra;
-using FenraTo.Web;
 using DevExpress.Xpf.Editors;
 using System.Reflection;
 using DevExpress.XtraEditors.DXErrorProvider;

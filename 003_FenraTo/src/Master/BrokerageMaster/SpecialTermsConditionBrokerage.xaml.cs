@@ -221,7 +221,7 @@ namespace FenraTo.Master.BrokerageMaster
                     }
                     base.IsLoading = true;
                     _loWebServer = ServiceFactory.CreateMainReportsClient();
-                    _loWebServer.getSettlementmasterCompleted += new EventHandler<LDMain.MainReportProxy.getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
+                    _loWebServer.getSettlementmasterCompleted += new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
                     _loWebServer.getSettlementmasterAsync(tnAnglSelectionExch, "", "", 0, loTransDt);
                 }
             }
@@ -526,7 +526,7 @@ namespace FenraTo.Master.BrokerageMaster
                 }
             }
         }
-        private void mClient_getClientlisttableCompleted(object sender, LDMain.AddonProxy.getClientlisttableCompletedEventArgs e)
+        private void mClient_getClientlisttableCompleted(object sender, FenraTo.AddonProxy.getClientlisttableCompletedEventArgs e)
         {
             try
             {
@@ -790,9 +790,9 @@ namespace FenraTo.Master.BrokerageMaster
                 dtTxnDt.Focus();
             }
         }
-        private void _loWebServer_getSettlementmasterCompleted(object sender, LDMain.MainReportProxy.getSettlementmasterCompletedEventArgs e)
+        private void _loWebServer_getSettlementmasterCompleted(object sender, FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
-            _loWebServer.getSettlementmasterCompleted -= new EventHandler<LDMain.MainReportProxy.getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
+            _loWebServer.getSettlementmasterCompleted -= new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
             base.IsLoading = false;
             lstStlemntMstr = new List<Model.getSettlementMaster>();
             if (!bPageLoad || (bPageLoad & e.Error == null))
@@ -1028,7 +1028,7 @@ namespace FenraTo.Master.BrokerageMaster
                         else
                             lcfilter = "And Ldfibs.fibsacct like '" + RadioName + "%' ";
 
-                    mAddon.getClientlisttableCompleted += new EventHandler<LDMain.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                    mAddon.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                     mAddon.getClientlisttableAsync(tn_Firmnumber, lnRecord, "Ldfibs", "Fibsacct1", " and Ldfibs.code like 'In%' ", "", "Oracle", "Button");
                     mClientSearch.GridControl.ShowLoadingPanel = true;
                 }
@@ -1036,7 +1036,7 @@ namespace FenraTo.Master.BrokerageMaster
                 {
                     if (RadioName == "All")
                         lcfilter = "";
-                    mAddon.getClientlisttableCompleted += new EventHandler<LDMain.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                    mAddon.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                     mAddon.getClientlisttableAsync(tn_Firmnumber, lnRecord, "Ldfibs", "Fibsacct1", lcfilter, "", "Button", null);
                     mClientSearch.GridControl.ShowLoadingPanel = true;
                 }
@@ -1196,13 +1196,13 @@ namespace FenraTo.Master.BrokerageMaster
             if (mAddon != null)
             {
                 mAddon.Abort();
-                mAddon.getClientlisttableCompleted -= new EventHandler<LDMain.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                mAddon.getClientlisttableCompleted -= new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                 mAddon = null;
             }
             if (_loWebServer != null)
             {
                 _loWebServer.Abort();
-                _loWebServer.getSettlementmasterCompleted -= new EventHandler<LDMain.MainReportProxy.getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
+                _loWebServer.getSettlementmasterCompleted -= new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(_loWebServer_getSettlementmasterCompleted);
                 _loWebServer = null;
             }
             #endregion

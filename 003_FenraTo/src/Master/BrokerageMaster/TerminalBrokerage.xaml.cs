@@ -21,14 +21,11 @@ using Model;
 using FenraTo.ReportDataProxy;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
-using FenraTo.LDMyProgressIndicator;
-using FenraTo.DataExchanges;
 using DevExpress.Xpf.Grid.TreeList;
 using System.Data;
 using System.Reflection;
 using FenraTo.CustomControl;
 using FenraTo.MasterProxy;
-using FenraTo.Web.Reports;
 using DevExpress.Xpf.Editors.DataPager;
 
 namespace FenraTo.Master.BrokerageMaster

@@ -24,7 +24,6 @@ using FenraTo.CustomControl;
 using MyLocal = System.Windows.Controls;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
-using FenraTo.Web.Reports;
 using System.ComponentModel;
 using DevExpress.Xpf.Editors;
 using DevExpress.Data;

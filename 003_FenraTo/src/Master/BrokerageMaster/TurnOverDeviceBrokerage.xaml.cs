@@ -16,14 +16,11 @@ namespace FenraTo.Master.BrokerageMaster
     using System.Windows.Markup;
     using System.Windows.Media.Animation;
     using FenraTo;
-    using LDMain.Web;
     using System.Windows.Threading;
     using DevExpress.Xpf.Editors.Settings;
     using DevExpress.Xpf.Printing;
     using TalteTra;
     using DevExpress.Xpf.Grid;
-    using TalteTra.Printing;
-    using SolvoRa.Report;
     using System.ComponentModel;
     using DevExpress.XtraReports.Parameters;
     using DevExpress.XtraReports.UI;

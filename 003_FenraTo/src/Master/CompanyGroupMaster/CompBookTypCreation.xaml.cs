@@ -4,7 +4,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.DataPager;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
-using AldeRia.bll;
 using FenraTo.AddonProxy;
 using FenraTo.CustomControl;
 using FenraTo.MasterProxy;

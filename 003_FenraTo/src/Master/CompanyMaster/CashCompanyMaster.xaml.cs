@@ -17,8 +17,6 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Docking;
 using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Printing;
-using AppControls.PrintControls;
-using LDMain.Web.Reports;
 using Model;
 using System.Reflection;
 using DevExpress.Xpf.Core;

@@ -12,7 +12,6 @@ using Microsoft.Win32;
 using System.ComponentModel;
 using System.Collections;
 using DevExpress.XtraReports;
-using LDMain.Web.Reports.Master.CompanyMaster;
 using FenraTo.ReportDataProxy;
 using TalteTra;
 using Model;

@@ -18,7 +18,6 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Printing;
 using FenraTo.ReportDataProxy;
-using LDMain.Web.Reports;
 using TalteTra;
 using DevExpress.Xpf.Editors.Settings;
 

@@ -4,7 +4,6 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Printing;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo;
 using FenraTo.CustomControl;
 using FenraTo.MasterProxy;

@@ -10,7 +10,7 @@ using System.Windows.Threading;
 using System.Xaml;
 using System.Xml.Linq;
 using System.IO;
-using LD.Model;
+using Model;
 using DevExpress.Xpf.Editors;
 using AppControls;
 using FenraTo.CustomControl;
@@ -25,7 +25,6 @@ using System.Data.Common;
 using System.ServiceModel;
 using FenraTo.MasterProxy;
 using System.Windows.Controls.Primitives;
-using LDAddon.bll;
 using TalteTra;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrinting;
@@ -43,7 +42,7 @@ namespace FenraTo.Master.ExtraChargesMaster
         private int ln_MaxRecNo = 0;
         string CurrCRUDState = string.Empty;
 
-        public List<LD.Model.GetPostingAccount> loPostingAccount;
+        public List<Model.GetPostingAccount> loPostingAccount;
         string lcSql = string.Empty;
         string p_Error = string.Empty;
         string lcPostingCode = string.Empty;
@@ -444,8 +443,8 @@ namespace FenraTo.Master.ExtraChargesMaster
             {
                 if (leChargesCode.SelectedItem != null)
                 {
-                    string aaa = (leChargesCode.SelectedItem as LD.Model.GetExtraCodeMaster).CHARGECODE;
-                    ctxtChargeDescription.Text = (leChargesCode.SelectedItem as LD.Model.GetExtraCodeMaster).INTERNALDESCRIPTION;
+                    string aaa = (leChargesCode.SelectedItem as Model.GetExtraCodeMaster).CHARGECODE;
+                    ctxtChargeDescription.Text = (leChargesCode.SelectedItem as Model.GetExtraCodeMaster).INTERNALDESCRIPTION;
                 }
             }
             catch (Exception aex)
@@ -460,8 +459,8 @@ namespace FenraTo.Master.ExtraChargesMaster
             {
                 if (leChargesCode.SelectedItem != null)
                 {
-                    string aaa = (leChargesCode.SelectedItem as LD.Model.GetExtraCodeMaster).CHARGECODE;
-                    ctxtChargeDescription.Text = (leChargesCode.SelectedItem as LD.Model.GetExtraCodeMaster).INTERNALDESCRIPTION;
+                    string aaa = (leChargesCode.SelectedItem as Model.GetExtraCodeMaster).CHARGECODE;
+                    ctxtChargeDescription.Text = (leChargesCode.SelectedItem as Model.GetExtraCodeMaster).INTERNALDESCRIPTION;
                 }
             }
             catch (Exception aex)
@@ -488,7 +487,7 @@ namespace FenraTo.Master.ExtraChargesMaster
             mListContainer = null;
             if (DeCompressor.ErrorHandle(e.Error, "")==true && DeCompressor.Execute(e.Result, out mListContainer) == true)
             {
-                leChargesCode.ItemsSource = DeCompressor.Execute<List<LD.Model.GetExtraCodeMaster>>(mListContainer[0].ListItem);
+                leChargesCode.ItemsSource = DeCompressor.Execute<List<Model.GetExtraCodeMaster>>(mListContainer[0].ListItem);
                 leChargesCode.AutoPopulateColumns = false;
                 leChargesCode.PopupWidth=360;
                 leChargesCode.PopupHeight=440;

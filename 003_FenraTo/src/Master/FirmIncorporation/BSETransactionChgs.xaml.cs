@@ -1,6 +1,5 @@
 using FenraTo.Common;
 using FenraTo.MasterProxy;
-using LDMain.MasterUserControls;
 using FenraTo.ReportDataProxy;
 using Model;
 using System;

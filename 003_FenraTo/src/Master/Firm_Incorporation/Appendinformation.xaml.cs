@@ -1,5 +1,4 @@
 using AppControls;
-using LDAddon.bll;
 using FenraTo;
 using FenraTo.AddonProxy;
 using FenraTo.MasterProxy;

@@ -17,8 +17,6 @@ using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.Web;
-using LDMain.Web.Reports;
 using Model;
 using DevExpress.XtraReports.UI;
 using Xceed.Wpf.Toolkit;

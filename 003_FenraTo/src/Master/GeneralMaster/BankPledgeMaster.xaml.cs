@@ -12,7 +12,6 @@ using System.Windows.Interop;
 using System.Windows.Input;
 using FenraTo.CustomControl;
 using FenraTo.MasterProxy;
-using AldeRia.bll;
 using Model;
 using System.ServiceModel;
 using TalteTra;

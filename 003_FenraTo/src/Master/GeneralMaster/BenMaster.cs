@@ -7,7 +7,6 @@ namespace FenraTo.Master.GeneralMaster
     using DevExpress.Xpf.Grid;
     using DevExpress.Xpf.LayoutControl;
     using TalteTra;
-    using LDAddon.bll;
     using FenraTo.AddonProxy;
     using FenraTo.CustomControl;
     using FenraTo.MasterProxy;

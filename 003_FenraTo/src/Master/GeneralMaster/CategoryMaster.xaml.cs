@@ -2,7 +2,6 @@ using AppControls;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo;
 using FenraTo.CustomControl;
 using Model;

@@ -17,8 +17,6 @@ using Model;
 
 using RowStatus = DevExpress.Data.RowStatus;
 
-using FenraTo.OperationsProxy;
-using Helpers;
 
 using System.Windows.Threading;
 

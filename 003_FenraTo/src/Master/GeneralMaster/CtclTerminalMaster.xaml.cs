@@ -15,8 +15,6 @@ using System.Collections;
 using FenraTo.ReportDataProxy;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Printing;
-using LDMain.Web.Reports;
-using LDMain.ReportPrint;
 using DevExpress.XtraReports.UI;
 using FenraTo.LDErrorWriter;
 using DevExpress.XtraPrinting;

@@ -16,8 +16,6 @@ using FenraTo;
 using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
-using LDMain.MasterResources;
-using SolvoRa.Resources;
 using Model;
 using SolvoRa;
 namespace FenraTo.Master.GeneralMaster

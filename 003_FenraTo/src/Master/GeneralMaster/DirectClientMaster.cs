@@ -3,8 +3,6 @@ using DevExpress.Xpf.Editors.DataPager;
 using DevExpress.Xpf.Editors.DataPager.DataSources;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
-using LDAddon.bll;
-using LDMain.ErrorManager;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;

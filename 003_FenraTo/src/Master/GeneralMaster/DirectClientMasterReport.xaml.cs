@@ -8,7 +8,6 @@ using System.Reflection;
 using System.Text.RegularExpressions;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
-using FenraTo.LDRegistry;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using AppControls;

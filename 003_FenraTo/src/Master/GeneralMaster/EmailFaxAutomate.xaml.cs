@@ -1,12 +1,9 @@
 using AppControls;
 using TalteTra;
-using SolvoRa.Report;
 using FenraTo;
 using FenraTo.AddonProxy;
-using LDMain.Helpers;
-using LDMain.Helpers.MessageModel;
+using AppControls.Helpers;
 using FenraTo.MasterProxy;
-using LDMain.Web.Reports;
 using Model;
 using System;
 using System.Collections.Generic;

@@ -6,7 +6,6 @@ using System.Linq;
 using DevExpress.XtraReports.UI;
 using System.Reflection;
 using FenraTo.LDErrorWriter;
-using LDMain.BasicMethod;
 using System.Windows.Input;
 using TalteTra;
 using System.Windows.Controls;

@@ -20,14 +20,9 @@ using DevExpress.Xpf.Core;
 using System.Data.OleDb;
 using System.Data.Odbc;
 using DevExpress.XtraReports.Native.Persistence;
-using FenraTo.Master.PrintControls;
-using LDMain.IC;
 using System.Collections;
 using DevExpress.XtraReports.Parameters;
-using LDMain.Logic.Bill;
-using SolvoRa.IACAddon;
 using FenraTo.CustomControl;
-using LD.Model.Master;
 
 namespace FenraTo.Master.GeneralMaster
 {

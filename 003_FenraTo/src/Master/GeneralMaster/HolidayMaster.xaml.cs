@@ -20,23 +20,18 @@ using DevExpress.XtraReports.UI;
 using System.IO;
 using FenraTo;
 using FenraTo.MasterProxy;
-using FenraTo.LDMessageHelper;
 using Model;
 using AppControls;
 using DevExpress.XtraPrinting.Native;
 using System.Windows.Controls.Primitives;
 using FenraTo.CustomControl;
-using FenraTo.Web;
 using DevExpress.Xpf.RichEdit;
 using DevExpress.XtraExport.Helpers;
 using DevExpress.Data.Filtering;
-using ReportDesigner;
 using DevExpress.Xpf.Controls;
-using FenraTo.Web.Reports.Master.GeneralMaster;
 using FenraTo.ReportDataProxy;
 using System.Windows.Interactivity;
 using TalteTra;
-using TalteTra.EncryptANDDecrypt;
 #endregion
 
 namespace FenraTo.Master.GeneralMaster

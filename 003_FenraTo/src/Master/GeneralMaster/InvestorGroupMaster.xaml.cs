@@ -16,7 +16,6 @@ using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
 using LD;
 using TalteTra;
-using LD.MessageProvider;
 using FenraTo.CustomControl;
 using Microsoft.VisualBasic;
 using DevExpress.Xpf.LayoutControl;
@@ -31,7 +30,6 @@ using DevExpress.Xpf.Editors.Helpers;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Editors.Settings.Extension;
 using DevExpress.Xpf.Grid;
-using DXPrint;
 
 #endregion Using Directives
 

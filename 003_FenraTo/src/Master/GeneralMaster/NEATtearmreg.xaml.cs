@@ -13,7 +13,6 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.LayoutControl;
 using FenraTo.MasterProxy;
-using LDMain.CodeGenerator;
 using System.Reflection;
 using AppControls;
 using System.ServiceModel;

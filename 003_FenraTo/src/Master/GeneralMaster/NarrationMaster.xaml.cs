@@ -16,7 +16,6 @@ namespace FenraTo.Master.GeneralMaster
     using FenraTo.LDErrorWriter;
     using TalteTra;
     using FenraTo.ReportDataProxy;
-    using LDMain.Web.Reports;
     using System.Windows.Input;
     using FenraTo.CustomControl;
     using FenraTo.AddonProxy;

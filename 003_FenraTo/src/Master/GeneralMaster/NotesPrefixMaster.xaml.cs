@@ -14,9 +14,7 @@ using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.QueryData.ScripwiseDetails;
 using DevExpress.Xpf.Editors.Filtering;
-using TalteTra;
 using DevExpress.Xpf.Editors;
-using LDAddon.bll;
 using AppControls;
 
 namespace FenraTo.Master.GeneralMaster 

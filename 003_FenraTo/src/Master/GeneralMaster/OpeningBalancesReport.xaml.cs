@@ -11,7 +11,6 @@ using DevExpress.Xpf.Editors;
 using AppControls;
 using Model;
 using FenraTo.MasterProxy;
-using System.Windows.Data;
 using System.Windows.Markup;
 using FenraTo.LDErrorWriter;
 

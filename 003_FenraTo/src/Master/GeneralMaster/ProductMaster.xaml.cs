@@ -7,7 +7,6 @@ using System.Windows.Controls;
 using System.Windows.Input;
 using AppControls;
 using TalteTra;
-using AldeRia.FenraTo.Structure;
 using Model;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;

@@ -9,7 +9,6 @@ using AppControls;
 using DevExpress.XtraReports.UI;
 using FenraTo.MasterProxy;
 using FenraTo.MISReportProxy;
-using LDMain.CommonReport;
 using System.ServiceModel;
 using System.Xml.Linq;
 using System.Configuration;
@@ -24,7 +23,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.XtraRichEdit.API.Native;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraReports.UserDesigner;
-using AppControls.Service;
 using Model;
 using TalteTra;
 

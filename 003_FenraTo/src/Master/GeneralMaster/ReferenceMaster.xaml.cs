@@ -13,12 +13,9 @@ using System.Collections.Generic;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Core.Native;
 using DevExpress.Xpf.Editors;
-using AldeRia.BLL;
-using AldeRia.ReportLib;
 using AppControls;
 using Model;
 using DevExpress.Xpf.Grid;
-using AldeRia.Tools.DataManipulation;
 
 namespace FenraTo.Master.GeneralMaster
 {

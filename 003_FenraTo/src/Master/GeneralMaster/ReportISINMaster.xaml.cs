@@ -1,8 +1,7 @@
 using AppControls;
 using DevExpress.Xpf.Grid;
-using LDMain.Helpers;
+using AppControls.Helpers;
 using FenraTo.MasterProxy;
-using LDMain.Service.Proxy;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -11,13 +11,11 @@ using FenraTo.ReportDataProxy;
 using TalteTra;
 using Model; 
 using DevExpress.XtraReports;
-using FenraTo.EvnoNia;
 using System.Reflection;
 using System.ServiceModel.Channels;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors;
 using DevExpress.Data;
-using FenraTo.Web.Reports.Master.GeneralMaster;
 #endregion
 
 namespace FenraTo.Master.GeneralMaster

@@ -4,13 +4,11 @@ using System.Windows;
 using System.Windows.Controls;
 using AppControls;
 using System.Collections.Generic;
-using FenraTo.Web.Reports;
 using FenraTo.CustomControl;
 using TalteTra;
 using System.ServiceModel;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.DataPager;
-using FenraTo.DXCustomEditor;
 namespace FenraTo.Master.GeneralMaster
 {
   

@@ -11,7 +11,6 @@ using System.Windows.Media.Animation;
 using System.Windows.Shapes;
 
 using AppControls;
-using Model = FenraTo.Master.GeneralMaster;
 using FenraTo.MasterProxy;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Grid;

@@ -11,15 +11,12 @@ namespace FenraTo.Master.GeneralMaster
     using System.Windows.Threading;
     using AppControls;
     using TalteTra;
-    using SolvoRa.Helpers;
+    using AppControls.Helpers;
     using FenraTo.CustomControl;
     using FenraTo.MasterProxy;
     using Model;
     using DevExpress.Xpf.Editors.DataPager;
     using DevExpress.Xpf.Grid;
-    using DexterityProxy;
-    using Model.OtherModels;
-    using SolvoRa.Report;
     using DevExpress.Xpf.Editors;
 
     #endregion

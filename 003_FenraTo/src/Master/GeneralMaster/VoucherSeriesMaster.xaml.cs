@@ -6,7 +6,7 @@ using System.Windows.Input;
 using System.Windows.Controls;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Editors;
-using SolvoRa.Helpers;
+using AppControls.Helpers;
 using FenraTo;
 using FenraTo.LDErrorWriter;
 using FenraTo.CustomControl;

@@ -5,11 +5,8 @@ using System.Collections.Generic;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Documents;
-using SolvoRa.Report;
-using SolvoRa.Main.Chat;
 using TalteTra;
 using Model;
-using LD.Printing;
 
 namespace FenraTo.Master.General_Master
 {

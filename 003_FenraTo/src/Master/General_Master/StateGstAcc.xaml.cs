@@ -11,7 +11,6 @@ using FenraTo.MasterProxy;
 using FenraTo.LDErrorWriter;
 using AppControls;
 using DevExpress.Xpf.Grid;
-using LD.Utilities;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
 using System.Windows.Threading;

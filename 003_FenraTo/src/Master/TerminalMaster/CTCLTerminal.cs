@@ -16,12 +16,9 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraReports.UI;
-using LDAddon.bll.LDShortcutKeyHelper;
 using FenraTo.AddonProxy;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.Web;
-using LDMain.Web.Reports;
 using Model;
 using FenraTo.CustomControl;
 

@@ -19,10 +19,8 @@ using FenraTo;
 using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
-using LDMain.Web.Reports.Master.GeneralMaster.BankMaster;
 using Model;
 using DevExpress.Xpf.Grid.Printing;
-using LDMain.Communication;
 using Xceed.Wpf.Toolkit;
 
 
