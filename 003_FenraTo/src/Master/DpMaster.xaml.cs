@@ -547,7 +547,7 @@ namespace FenraTo.Master
         void GetExchMast()
         {
             loImport = ServiceFactory.CreateImportClient();
-            loImport.getExchangeMasterCompleted += new EventHandler<getExchangeMasterCompletedEventArgs>(loImport_getExchangeMasterCompleted);
+            loImport.getExchangeMasterCompleted += new EventHandler<ImportProxy.getExchangeMasterCompletedEventArgs>(loImport_getExchangeMasterCompleted);
             loImport.getExchangeMasterAsync(null);
         }
         public void GridColumnGenerator()
@@ -1005,7 +1005,7 @@ namespace FenraTo.Master
                 {
                     bzyIndctr.IsBusy = true;
                     mClient = ServiceFactory.CreateMasterClient();
-                    mClient.getDpDetailsCompleted += new EventHandler<getDpDetailsCompletedEventArgs>(mClient_getDpDetailsCompleted);
+                    mClient.getDpDetailsCompleted += new EventHandler<MasterProxy.getDpDetailsCompletedEventArgs>(mClient_getDpDetailsCompleted);
                     mClient.getDpDetailsAsync(vMainString, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, vUserState);
                 }
             }
@@ -1061,9 +1061,9 @@ namespace FenraTo.Master
 
         #region Service Client Events
 
-        void mClient_getDpDetailsCompleted(object sender, getDpDetailsCompletedEventArgs e)
+        void mClient_getDpDetailsCompleted(object sender, MasterProxy.getDpDetailsCompletedEventArgs e)
         {
-            mClient.getDpDetailsCompleted -= new EventHandler<getDpDetailsCompletedEventArgs>(mClient_getDpDetailsCompleted);
+            mClient.getDpDetailsCompleted -= new EventHandler<MasterProxy.getDpDetailsCompletedEventArgs>(mClient_getDpDetailsCompleted);
 
             gcFileStream = e.Result.ZipStream;
             gcFileName = e.Result.ZipName;
@@ -1446,9 +1446,9 @@ namespace FenraTo.Master
             }
         }
 
-        void loImport_getExchangeMasterCompleted(object sender, getExchangeMasterCompletedEventArgs e)
+        void loImport_getExchangeMasterCompleted(object sender, ImportProxy.getExchangeMasterCompletedEventArgs e)
         {
-            loImport.getExchangeMasterCompleted -= new EventHandler<getExchangeMasterCompletedEventArgs>(loImport_getExchangeMasterCompleted);
+            loImport.getExchangeMasterCompleted -= new EventHandler<ImportProxy.getExchangeMasterCompletedEventArgs>(loImport_getExchangeMasterCompleted);
             IsLoading = false;
             _listExchange = new List<getExchangemaster>();
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out _listExchange,false,"",""))
@@ -1961,7 +1961,7 @@ namespace FenraTo.Master
                 mClient.UpdateDpMasterCompleted -= new EventHandler<UpdateDpMasterCompletedEventArgs>(mClient_UpdateDpMasterCompleted);
                 mClient.getDpAccCriteriaCompleted -= new EventHandler<getDpAccCriteriaCompletedEventArgs>(mClient_getDpAccCriteriaCompleted);
                 mClient.GetInternalCodesCompleted -= new EventHandler<GetInternalCodesCompletedEventArgs>(mClient_GetInternalCodesCompleted);
-                mClient.getDpDetailsCompleted -= new EventHandler<getDpDetailsCompletedEventArgs>(mClient_getDpDetailsCompleted);
+                mClient.getDpDetailsCompleted -= new EventHandler<MasterProxy.getDpDetailsCompletedEventArgs>(mClient_getDpDetailsCompleted);
 
                 mClient.GetDpLookupCompleted -= new EventHandler<GetDpLookupCompletedEventArgs>(mClient_GetDpLookupCompleted);
 
@@ -1985,7 +1985,7 @@ namespace FenraTo.Master
             if (loImport != null)
             {
                 loImport.Abort();
-                loImport.getExchangeMasterCompleted -= new EventHandler<getExchangeMasterCompletedEventArgs>(loImport_getExchangeMasterCompleted);
+                loImport.getExchangeMasterCompleted -= new EventHandler<ImportProxy.getExchangeMasterCompletedEventArgs>(loImport_getExchangeMasterCompleted);
                 loImport = null;
             }
             #endregion

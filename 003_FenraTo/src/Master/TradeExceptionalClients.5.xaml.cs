@@ -177,8 +177,8 @@ namespace FenraTo.Master
                 mClient.insertfilefetchCompleted -= new EventHandler<insertfilefetchCompletedEventArgs>(mClient_insertfilefetchCompleted);
                 mClient.setrmschildcatCompleted -= new EventHandler<setrmschildcatCompletedEventArgs>(mClient_setrmschildcatCompleted);
                 mClient.getExchBookTypeComboCompleted -= new EventHandler<getExchBookTypeComboCompletedEventArgs>(mClient_getExchBookTypeComboCompleted);
-                mClient.getMasterDetailsCompleted -= new EventHandler<getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
-                mClient.getProductMasterCompleted -= new EventHandler<getProductMasterCompletedEventArgs>(mClient_getProductMasterCompleted);
+                mClient.getMasterDetailsCompleted -= new EventHandler<MasterProxy.getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
+                mClient.getProductMasterCompleted -= new EventHandler<MasterProxy.getProductMasterCompletedEventArgs>(mClient_getProductMasterCompleted);
                 mClient.getrmscatlookupCompleted -= new EventHandler<getrmscatlookupCompletedEventArgs>(mClient_getrmscatlookupCompleted);
                 mClient.Abort();
             }
@@ -563,10 +563,10 @@ namespace FenraTo.Master
             }
         }
 
-        void mClient_getProductMasterCompleted(object sender, getProductMasterCompletedEventArgs e)
+        void mClient_getProductMasterCompleted(object sender, MasterProxy.getProductMasterCompletedEventArgs e)
         {
             IsLoading = false;
-            mClient.getProductMasterCompleted -= new EventHandler<getProductMasterCompletedEventArgs>(mClient_getProductMasterCompleted);
+            mClient.getProductMasterCompleted -= new EventHandler<MasterProxy.getProductMasterCompletedEventArgs>(mClient_getProductMasterCompleted);
             try
             {
                 _listProduct = new List<ProductMaster>();
@@ -589,11 +589,11 @@ namespace FenraTo.Master
             }
         }
 
-        void mClient_getMasterDetailsCompleted(object sender, getMasterDetailsCompletedEventArgs e)
+        void mClient_getMasterDetailsCompleted(object sender, MasterProxy.getMasterDetailsCompletedEventArgs e)
         {
 
             IsLoading = false;
-            mClient.getMasterDetailsCompleted -= new EventHandler<getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
+            mClient.getMasterDetailsCompleted -= new EventHandler<MasterProxy.getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
             try
             {
                 if (DeCompressor.ErrorHandle(e.Error, string.Empty, null) == true)

@@ -280,7 +280,7 @@ namespace FenraTo.Master
             mClient = ServiceFactory.CreateMasterClient();
             mClient.getProductMasterCompleted += mClient_getProductMasterCompleted;
             mClient.getProductMasterAsync("", null);
-            mClient.getMasterDetailsCompleted += new EventHandler<getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
+            mClient.getMasterDetailsCompleted += new EventHandler<MasterProxy.getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
             // 32 selects which master list the service returns; the completed handler decides how
             // it is used.
             mClient.getMasterDetailsAsync(32, string.Empty);

@@ -568,7 +568,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
 
             mDos = ServiceFactory.CreateMyReportsClient();
-            mDos.GetDosBrokerageSharingCompleted += new EventHandler<GetDosBrokerageSharingCompletedEventArgs>(mDos_DosBrokerageSharingCompleted);
+            mDos.GetDosBrokerageSharingCompleted += new EventHandler<ReportDataProxy.GetDosBrokerageSharingCompletedEventArgs>(mDos_DosBrokerageSharingCompleted);
             // The last argument is the output name. It comes back as the completion's user state
             // and chooses the output path there.
             mDos.GetDosBrokerageSharingAsync(lcFilterCriteria, _PrintOptionsSC.cFileName, noofcopies, _PrintOptionsSC.OutputIndex, "", "", _PrintOptionsSC.PrintOption);
@@ -1577,10 +1577,10 @@ namespace FenraTo.Master.BrokerageMaster
         /// the XML and builds the report locally. The other outputs pass the file on with a code:
         /// Printer 1, File 2, Dos Preview 4.
         /// </summary>
-        private void mDos_DosBrokerageSharingCompleted(object sender, GetDosBrokerageSharingCompletedEventArgs e)
+        private void mDos_DosBrokerageSharingCompleted(object sender, ReportDataProxy.GetDosBrokerageSharingCompletedEventArgs e)
         {
             IsLoading = false;
-            mDos.GetDosBrokerageSharingCompleted += new EventHandler<GetDosBrokerageSharingCompletedEventArgs>(mDos_DosBrokerageSharingCompleted);
+            mDos.GetDosBrokerageSharingCompleted += new EventHandler<ReportDataProxy.GetDosBrokerageSharingCompletedEventArgs>(mDos_DosBrokerageSharingCompleted);
             if (e.UserState.Equals("Window Preview"))
             {
                 string lcFilterData = string.Empty;
@@ -1652,7 +1652,7 @@ namespace FenraTo.Master.BrokerageMaster
             if (mDos != null)
             {
                 mDos.Abort();
-                mDos.GetDosBrokerageSharingCompleted -= new EventHandler<GetDosBrokerageSharingCompletedEventArgs>(mDos_DosBrokerageSharingCompleted);
+                mDos.GetDosBrokerageSharingCompleted -= new EventHandler<ReportDataProxy.GetDosBrokerageSharingCompletedEventArgs>(mDos_DosBrokerageSharingCompleted);
                 mDos = null;
             }
             myPager.PagerIndexChanged -= new MyPager.PageIndexhandler(myPager_PagerIndexChanged);

@@ -591,7 +591,7 @@ namespace FenraTo.Master.BrokerageMaster
             // copy.
             ActCopies=(_PrintOptionsSC.OutputIndex == 0 || _PrintOptionsSC.OutputIndex == 1 )? Convert.ToInt32(_PrintOptionsSC.NoofCopies) : 1;
             mDos = ServiceFactory.CreateMyReportsClient();
-            mDos.GetDosCarryForwardBrokerageCompleted += new EventHandler<GetDosCarryForwardBrokerageCompletedEventArgs>(mDos_GetDosCarryForwardBrokerageCompleted);
+            mDos.GetDosCarryForwardBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosCarryForwardBrokerageCompletedEventArgs>(mDos_GetDosCarryForwardBrokerageCompleted);
             mDos.GetDosCarryForwardBrokerageAsync(pcBrokCode, _PrintOptionsSC.cFileName, ActCopies, _PrintOptionsSC.OutputIndex, "", "", _PrintOptionsSC.PrintOption);
         }
 
@@ -599,10 +599,10 @@ namespace FenraTo.Master.BrokerageMaster
         /// The user state is the print option chosen. Window Preview opens the report in the viewer
         /// with the extracted file. The other three send the result straight to PrintFactory.
         /// </summary>
-        private void mDos_GetDosCarryForwardBrokerageCompleted(object sender, GetDosCarryForwardBrokerageCompletedEventArgs e)
+        private void mDos_GetDosCarryForwardBrokerageCompleted(object sender, ReportDataProxy.GetDosCarryForwardBrokerageCompletedEventArgs e)
         {
             this.IsLoading = false;
-            mDos.GetDosCarryForwardBrokerageCompleted -= new EventHandler<GetDosCarryForwardBrokerageCompletedEventArgs>(mDos_GetDosCarryForwardBrokerageCompleted);
+            mDos.GetDosCarryForwardBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosCarryForwardBrokerageCompletedEventArgs>(mDos_GetDosCarryForwardBrokerageCompleted);
             string lcBrok = string.Empty;
             if (usrReportCarryForwardBrokerage.chkEntAcc.IsChecked == false)
             {
@@ -1541,7 +1541,7 @@ namespace FenraTo.Master.BrokerageMaster
             if (mDos != null)
             {
                 mDos.Abort();
-                mDos.GetDosCarryForwardBrokerageCompleted -= new EventHandler<GetDosCarryForwardBrokerageCompletedEventArgs>(mDos_GetDosCarryForwardBrokerageCompleted);
+                mDos.GetDosCarryForwardBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosCarryForwardBrokerageCompletedEventArgs>(mDos_GetDosCarryForwardBrokerageCompleted);
             }
             if (mSearchBox != null)
             {

@@ -949,7 +949,7 @@ namespace FenraTo.Master.BrokerageMaster
                         lnNoOfCopy = 1;
 
                     //  Report Calling
-                    mDos.GetDosClientScripBrokerageCompleted += new EventHandler<GetDosClientScripBrokerageCompletedEventArgs>(mDos_GetDosClientScripBrokerageCompleted);
+                    mDos.GetDosClientScripBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosClientScripBrokerageCompletedEventArgs>(mDos_GetDosClientScripBrokerageCompleted);
                     mDos.GetDosClientScripBrokerageAsync(lcMainString, _PrintOptionsSC.cFileName, lnNoOfCopy, _PrintOptionsSC.OutputIndex, _PrintOptionsSC.AlphaSelFrom, _PrintOptionsSC.AlphaSelTo, _PrintOptionsSC.PrintOption);
                 }
             }
@@ -1345,7 +1345,7 @@ namespace FenraTo.Master.BrokerageMaster
                         lc_SqlStr = "And Substr(Ldfibs.Code, 1, 2) = 'In' And Ldfibs.fibsacct like '" + lc_BtnTxt + "%' ";
 
                     //on Button click call mClientSearch DataContext
-                    mAddon.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                    mAddon.getClientlisttableCompleted += new EventHandler<AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                     mAddon.getClientlisttableAsync(IbtnNo, lnCond, "Ldfibs", "Fibsacct1", lc_SqlStr, "", "Oracle", "Button");
 
                     mClientSearch.GridControl.ShowLoadingPanel = true;
@@ -1358,7 +1358,7 @@ namespace FenraTo.Master.BrokerageMaster
                         lc_SqlStr = "";
 
                     //on Refresh call mClientSearch DataContext
-                    mAddon.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                    mAddon.getClientlisttableCompleted += new EventHandler<AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                     mAddon.getClientlisttableAsync(IbtnNo, lnCond, "Ldfibs", "Fibsacct1", lc_SqlStr, "", "Button");
 
                     mClientSearch.GridControl.ShowLoadingPanel = true;
@@ -1436,10 +1436,10 @@ namespace FenraTo.Master.BrokerageMaster
 
         #region mClient service event
 
-        private void mDos_GetDosClientScripBrokerageCompleted(object sender, GetDosClientScripBrokerageCompletedEventArgs e)
+        private void mDos_GetDosClientScripBrokerageCompleted(object sender, ReportDataProxy.GetDosClientScripBrokerageCompletedEventArgs e)
         {
             IsLoading = false;
-            mDos.GetDosClientScripBrokerageCompleted += new EventHandler<GetDosClientScripBrokerageCompletedEventArgs>(mDos_GetDosClientScripBrokerageCompleted);
+            mDos.GetDosClientScripBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosClientScripBrokerageCompletedEventArgs>(mDos_GetDosClientScripBrokerageCompleted);
 
             Int32 lnMode;
 
@@ -1572,7 +1572,7 @@ namespace FenraTo.Master.BrokerageMaster
         /// <summary>
         /// on Button and Refresh call mAddon/mclient_getClientlisttableCompleted completed
         /// </summary>
-        private void mClient_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        private void mClient_getClientlisttableCompleted(object sender, AddonProxy.getClientlisttableCompletedEventArgs e)
         {
             try
             {
@@ -1805,13 +1805,13 @@ namespace FenraTo.Master.BrokerageMaster
             if (mDos != null)
             {
                 mDos.Abort();
-                mDos.GetDosClientScripBrokerageCompleted -= new EventHandler<GetDosClientScripBrokerageCompletedEventArgs>(mDos_GetDosClientScripBrokerageCompleted);
+                mDos.GetDosClientScripBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosClientScripBrokerageCompletedEventArgs>(mDos_GetDosClientScripBrokerageCompleted);
                 mDos = null;
             }
             if (mAddon != null)
             {
                 mAddon.Abort();
-                mAddon.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                mAddon.getClientlisttableCompleted -= new EventHandler<AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                 mAddon = null;
             }
             addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
@@ -2303,7 +2303,7 @@ namespace FenraTo.Master.BrokerageMaster
                         lc_SqlStr = "And Substr(Ldfibs.Code, 1, 2) = 'In' And Ldfibs.fibsacct like '" + lc_BtnTxt + "%' ";
 
                     //on Button click call mPSearchBox DataContext
-                    mAddon.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                    mAddon.getClientlisttableCompleted += new EventHandler<AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                     mAddon.getClientlisttableAsync(IbtnNo, lnCond, "Ldfibs", "Fibsacct1", lc_SqlStr, "", "Oracle");
 
                     mPSearchBox.GridControl.ShowLoadingPanel = true;
@@ -2315,7 +2315,7 @@ namespace FenraTo.Master.BrokerageMaster
                         lc_SqlStr = "";
 
                     //on Refresh call mPSearchBox DataContext
-                    mAddon.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                    mAddon.getClientlisttableCompleted += new EventHandler<AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                     mAddon.getClientlisttableAsync(IbtnNo, lnCond, "Ldfibs", "Fibsacct1", lc_SqlStr, "", "Button");
 
                     mPSearchBox.GridControl.ShowLoadingPanel = true;

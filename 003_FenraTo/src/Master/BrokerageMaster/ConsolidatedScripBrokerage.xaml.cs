@@ -1336,7 +1336,7 @@ namespace FenraTo.Master.BrokerageMaster
             int CopyCount = (_PrintOptionsSC.OutputIndex == 0 || _PrintOptionsSC.OutputIndex == 1) ? Convert.ToInt32(_PrintOptionsSC.NoofCopies) : 1;
             lcSubString = (usrRptConsScripBrok.rdAlpha.IsChecked == true ? "Alphabetical" : "CodeWise");
             mDos = ServiceFactory.CreateMyReportsClient();
-            mDos.GetDosConsolidatedScripBrokerageCompleted += new EventHandler<GetDosConsolidatedScripBrokerageCompletedEventArgs>(mDos_GetDosConsolidatedScripBrokerageCompleted);
+            mDos.GetDosConsolidatedScripBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosConsolidatedScripBrokerageCompletedEventArgs>(mDos_GetDosConsolidatedScripBrokerageCompleted);
             mDos.GetDosConsolidatedScripBrokerageAsync(lcFilterCriteria, _PrintOptionsSC.cFileName, CopyCount, _PrintOptionsSC.OutputIndex, lcSubString, "", _PrintOptionsSC.PrintOption);
         }
 
@@ -1403,10 +1403,10 @@ namespace FenraTo.Master.BrokerageMaster
             }
         }
 
-        private void mDos_GetDosConsolidatedScripBrokerageCompleted(object sender, GetDosConsolidatedScripBrokerageCompletedEventArgs e)
+        private void mDos_GetDosConsolidatedScripBrokerageCompleted(object sender, ReportDataProxy.GetDosConsolidatedScripBrokerageCompletedEventArgs e)
         {
             IsLoading = false;
-            mDos.GetDosConsolidatedScripBrokerageCompleted -= new EventHandler<GetDosConsolidatedScripBrokerageCompletedEventArgs>(mDos_GetDosConsolidatedScripBrokerageCompleted);
+            mDos.GetDosConsolidatedScripBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosConsolidatedScripBrokerageCompletedEventArgs>(mDos_GetDosConsolidatedScripBrokerageCompleted);
             if (e.UserState.Equals("Window Preview"))
             {
                 // The range filter is rebuilt from the dialog here, because the preview report
@@ -1635,7 +1635,7 @@ namespace FenraTo.Master.BrokerageMaster
             if (mDos != null)
             {
                 mDos.Abort();
-                mDos.GetDosConsolidatedScripBrokerageCompleted -= new EventHandler<GetDosConsolidatedScripBrokerageCompletedEventArgs>(mDos_GetDosConsolidatedScripBrokerageCompleted);
+                mDos.GetDosConsolidatedScripBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosConsolidatedScripBrokerageCompletedEventArgs>(mDos_GetDosConsolidatedScripBrokerageCompleted);
                 mDos = null;
             }
             addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);

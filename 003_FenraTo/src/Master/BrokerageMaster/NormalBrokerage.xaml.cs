@@ -878,7 +878,7 @@ namespace FenraTo.Master.BrokerageMaster
             // The copy count applies only to Printer and File. Preview modes always use 1.
             int tmpNoOfCopies = _PrintOptionsSC.OutputIndex == 0 || _PrintOptionsSC.OutputIndex == 1 ? Convert.ToInt32(_PrintOptionsSC.NoofCopies) : 1;
             mDos = ServiceFactory.CreateMyReportsClient();
-            mDos.GetDosNormalBrokerageCompleted += new EventHandler<GetDosNormalBrokerageCompletedEventArgs>(mDos_GetDosNormalBrokerageCompleted);
+            mDos.GetDosNormalBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosNormalBrokerageCompletedEventArgs>(mDos_GetDosNormalBrokerageCompleted);
             mDos.GetDosNormalBrokerageAsync(lcFilterCriteria, _PrintOptionsSC.cFileName, tmpNoOfCopies, (int)_PrintOptionsSC.OutputIndex, "", "", lcOptionType, _PrintOptionsSC.PrintOption);
         }
         private void btnExcel_Click(object sender, BasicButtonArgs e)
@@ -1485,7 +1485,7 @@ namespace FenraTo.Master.BrokerageMaster
         }
         #endregion
         #region Events
-        private void mDos_GetDosNormalBrokerageCompleted(object sender, GetDosNormalBrokerageCompletedEventArgs e)
+        private void mDos_GetDosNormalBrokerageCompleted(object sender, ReportDataProxy.GetDosNormalBrokerageCompletedEventArgs e)
         {
             mDos.GetDosNormalBrokerageCompleted -= mDos_GetDosNormalBrokerageCompleted;
             IsLoading = false;

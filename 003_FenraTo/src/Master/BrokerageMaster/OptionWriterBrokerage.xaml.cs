@@ -595,7 +595,7 @@ namespace FenraTo.Master.BrokerageMaster
         /// For window preview, the result is unzipped to XML and the report reads it by file name.
         /// The other outputs go to PrintFactory.
         /// </summary>
-        void mDos_GetDosOptionWriterBrokerageCompleted(object sender, GetDosOptionWriterBrokerageCompletedEventArgs e)
+        void mDos_GetDosOptionWriterBrokerageCompleted(object sender, ReportDataProxy.GetDosOptionWriterBrokerageCompletedEventArgs e)
         {
         mDos.GetDosOptionWriterBrokerageCompleted -= mDos_GetDosOptionWriterBrokerageCompleted;
             this.IsLoading = false;

@@ -817,7 +817,7 @@ namespace FenraTo.Master.BrokerageMaster
             Noofcopies = (_PrintOptionsSC.OutputIndex == 0 || _PrintOptionsSC.OutputIndex == 1) ? Convert.ToInt32(_PrintOptionsSC.NoofCopies) : 1;
             lcSubString = usrReporTerminalBrokerage.rdAlpha.IsChecked == true ? "Alphabetical" : "CodeWise";
             mDos = ServiceFactory.CreateMyReportsClient();
-            mDos.GetDosTerminalBrokerageCompleted += new EventHandler<GetDosTerminalBrokerageCompletedEventArgs>(mDos_GetDosTerminalBrokerage);
+            mDos.GetDosTerminalBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosTerminalBrokerageCompletedEventArgs>(mDos_GetDosTerminalBrokerage);
             mDos.GetDosTerminalBrokerageAsync(lcFilterCriteria, _PrintOptionsSC.cFileName, Noofcopies, _PrintOptionsSC.OutputIndex, lcSubString, "", _PrintOptionsSC.PrintOption);
 
         }
@@ -842,7 +842,7 @@ namespace FenraTo.Master.BrokerageMaster
             if (mDos != null)
             {
                 mDos.Abort();
-                mDos.GetDosTerminalBrokerageCompleted -= new EventHandler<GetDosTerminalBrokerageCompletedEventArgs>(mDos_GetDosTerminalBrokerage);
+                mDos.GetDosTerminalBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosTerminalBrokerageCompletedEventArgs>(mDos_GetDosTerminalBrokerage);
             }
             addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
@@ -888,10 +888,10 @@ namespace FenraTo.Master.BrokerageMaster
         #endregion
 
         #region Data Retrieval
-        void mDos_GetDosTerminalBrokerage(object sender, GetDosTerminalBrokerageCompletedEventArgs e)
+        void mDos_GetDosTerminalBrokerage(object sender, ReportDataProxy.GetDosTerminalBrokerageCompletedEventArgs e)
         {
             IsLoading = false;
-            mDos.GetDosTerminalBrokerageCompleted -= new EventHandler<GetDosTerminalBrokerageCompletedEventArgs>(mDos_GetDosTerminalBrokerage);
+            mDos.GetDosTerminalBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosTerminalBrokerageCompletedEventArgs>(mDos_GetDosTerminalBrokerage);
             string lcFilterString = string.Empty;
             if (usrReporTerminalBrokerage.chkEntAcc.IsChecked == false && usrReporTerminalBrokerage.cboBrokA.Text.Trim() != string.Empty && usrReporTerminalBrokerage.cboBrokB.Text.Trim() != string.Empty)
             {// Criteria is Brokerage Code

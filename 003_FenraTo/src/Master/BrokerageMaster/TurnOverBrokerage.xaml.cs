@@ -726,14 +726,14 @@ namespace FenraTo.Master.BrokerageMaster
 
             cRange = usrReporTurnOverBrokerage.rdAlpha.IsChecked == true ? "Alphabetical" : "CodeWise";
             mDos = ServiceFactory.CreateMyReportsClient();
-            mDos.GetDosTurnOverBrokerageCompleted += new EventHandler<GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
+            mDos.GetDosTurnOverBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
             mDos.GetDosTurnOverBrokerageAsync(lcBroker, _PrintOptionsSC.cFileName, lnReportCopies, _PrintOptionsSC.OutputIndex, cRange, "", tcOptionType, _PrintOptionsSC.PrintOption);
         }
 
-        void mDos_GetDosTurnOverBrokerageCompleted(object sender, GetDosTurnOverBrokerageCompletedEventArgs e)
+        void mDos_GetDosTurnOverBrokerageCompleted(object sender, ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs e)
         {
             IsLoading = false;
-            mDos.GetDosTurnOverBrokerageCompleted -= new EventHandler<GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
+            mDos.GetDosTurnOverBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
 
             if (e.UserState.Equals("Window Preview"))
             {
@@ -1898,7 +1898,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
             if (mDos != null)
             {
-                mDos.GetDosTurnOverBrokerageCompleted -= new EventHandler<GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
+                mDos.GetDosTurnOverBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
             }
             #endregion
 

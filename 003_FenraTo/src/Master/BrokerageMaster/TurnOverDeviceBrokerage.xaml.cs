@@ -699,14 +699,14 @@ namespace FenraTo.Master.BrokerageMaster
             int lnNoOfCopy = _PrintOptionsSC.OutputIndex == 0 || _PrintOptionsSC.OutputIndex == 1 ? Convert.ToInt32(_PrintOptionsSC.NoofCopies) : 1;
             string lcOrderby = usrReporTurnOverBrokerage.rdAlpha.IsChecked == true ? "Alphabetical" : "CodeWise";
             mDos = ServiceFactory.CreateMyReportsClient();
-            mDos.GetDosTurnOverBrokerageCompleted += new EventHandler<GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
+            mDos.GetDosTurnOverBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
             // The print option is passed as the user state so the completed handler can tell which
             // output was asked for.
             mDos.GetDosTurnOverBrokerageAsync(sqlstr1, _PrintOptionsSC.cFileName, lnNoOfCopy, _PrintOptionsSC.OutputIndex, lcOrderby, "", tcOptionType, _PrintOptionsSC.PrintOption);
 
         }
 
-        void mDos_GetDosTurnOverBrokerageCompleted(object sender, GetDosTurnOverBrokerageCompletedEventArgs e)
+        void mDos_GetDosTurnOverBrokerageCompleted(object sender, ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs e)
         {
             this.IsLoading = false;
             mDos.GetDosTurnOverBrokerageCompleted -= mDos_GetDosTurnOverBrokerageCompleted;

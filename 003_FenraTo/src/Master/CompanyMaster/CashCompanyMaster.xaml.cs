@@ -531,7 +531,7 @@ namespace FenraTo.Master.CompanyMaster
                
                 mDos = ServiceFactory.CreateMyReportsClient();
                 int iLoopCnt = _PrintOptionsSC.OutputIndex == 0 || _PrintOptionsSC.OutputIndex == 1 ? Convert.ToInt32(_PrintOptionsSC.NoofCopies) : 1;
-                mDos.GetDosCashCompanyMasterCompleted += new EventHandler<GetDosCashCompanyMasterCompletedEventArgs>(mDos_GetDosCashCompanyMasterCompleted);
+                mDos.GetDosCashCompanyMasterCompleted += new EventHandler<ReportDataProxy.GetDosCashCompanyMasterCompletedEventArgs>(mDos_GetDosCashCompanyMasterCompleted);
                 mDos.GetDosCashCompanyMasterAsync(lcWhere,_PrintOptionsSC.cFileName, iLoopCnt, _PrintOptionsSC.OutputIndex, CurrentCompany.Telnofen, lcOrderBy1, _PrintOptionsSC.AlphaSelFrom, _PrintOptionsSC.AlphaSelTo,
                                                     _PrintOptionsSC.AlphaSelFrom, _PrintOptionsSC.AlphaSelTo, _PrintOptionsSC.PrintOption);
                }
@@ -1360,12 +1360,12 @@ namespace FenraTo.Master.CompanyMaster
             return isValid;
         }
         #endregion
-        void mDos_GetDosCashCompanyMasterCompleted(object sender, GetDosCashCompanyMasterCompletedEventArgs e)
+        void mDos_GetDosCashCompanyMasterCompleted(object sender, ReportDataProxy.GetDosCashCompanyMasterCompletedEventArgs e)
         {
 
             
             IsLoading = false;
-            mDos.GetDosCashCompanyMasterCompleted -= new EventHandler<GetDosCashCompanyMasterCompletedEventArgs>(mDos_GetDosCashCompanyMasterCompleted);
+            mDos.GetDosCashCompanyMasterCompleted -= new EventHandler<ReportDataProxy.GetDosCashCompanyMasterCompletedEventArgs>(mDos_GetDosCashCompanyMasterCompleted);
             if (e.UserState.Equals("Window Preview"))
             {
                     DeCompressor.UnZipFile(e.Result, ".xml", false);

@@ -1882,13 +1882,13 @@ namespace FenraTo.Master.CompanyMaster
             {
                 int tnNoOfCopies = (ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) ? Convert.ToInt32(nspnTotcopies.Value) : (1);
                 FrmControl = "Window Preview";
-                mobject.getDerivativeDosFileCompleted += new EventHandler<getDerivativeDosFileCompletedEventArgs>(mobject_getDerivativeDosFileCompleted);
+                mobject.getDerivativeDosFileCompleted += new EventHandler<ReportDataProxy.getDerivativeDosFileCompletedEventArgs>(mobject_getDerivativeDosFileCompleted);
                 mobject.getDerivativeDosFileAsync(ctxtFilename.Text.Trim() + "|" + dates, FrmControl, tnNoOfCopies, CurrentCompany.Telnofen.ToString(), strFilter, ccboOutputdevice.SelectedIndex, ccboOutputdevice.Text);
             }
             else
             {
                 int tnNoOfCopies = (ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) ? Convert.ToInt32(nspnTotcopies.Value) : (1);
-                mobject.getDerivativeDosFileCompleted += new EventHandler<getDerivativeDosFileCompletedEventArgs>(mobject_getDerivativeDosFileCompleted);
+                mobject.getDerivativeDosFileCompleted += new EventHandler<ReportDataProxy.getDerivativeDosFileCompletedEventArgs>(mobject_getDerivativeDosFileCompleted);
                 mobject.getDerivativeDosFileAsync(ctxtFilename.Text.Trim() + "|" + dates, FrmControl, tnNoOfCopies, CurrentCompany.Telnofen.ToString(), strFilter, ccboOutputdevice.SelectedIndex, ccboOutputdevice.Text);
             }
         }
@@ -1915,9 +1915,9 @@ namespace FenraTo.Master.CompanyMaster
             new ReportModel(lc1, this,null, true);
         }
 
-        void mobject_getDerivativeDosFileCompleted(object sender, getDerivativeDosFileCompletedEventArgs e)
+        void mobject_getDerivativeDosFileCompleted(object sender, ReportDataProxy.getDerivativeDosFileCompletedEventArgs e)
         {
-            mobject.getDerivativeDosFileCompleted -= new EventHandler<getDerivativeDosFileCompletedEventArgs>(mobject_getDerivativeDosFileCompleted);
+            mobject.getDerivativeDosFileCompleted -= new EventHandler<ReportDataProxy.getDerivativeDosFileCompletedEventArgs>(mobject_getDerivativeDosFileCompleted);
             if (e.UserState.Equals("Dos Preview") || e.UserState.Equals("File") || e.UserState.Equals("Printer"))
             {
                 if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty))
@@ -2151,7 +2151,7 @@ namespace FenraTo.Master.CompanyMaster
             if (mobject != null)
             {
                 mobject.Abort();
-                mobject.getDerivativeDosFileCompleted -= new EventHandler<getDerivativeDosFileCompletedEventArgs>(mobject_getDerivativeDosFileCompleted);
+                mobject.getDerivativeDosFileCompleted -= new EventHandler<ReportDataProxy.getDerivativeDosFileCompletedEventArgs>(mobject_getDerivativeDosFileCompleted);
                 mobject.GetDerivativeMarketLoadCompleted -= new EventHandler<GetDerivativeMarketLoadCompletedEventArgs>(mobject_GetDerivativeMarketLoadCompleted);
                 mobject.GetDerivativeMarketLoadCompleted -= new EventHandler<GetDerivativeMarketLoadCompletedEventArgs>(mClient_GetDerivativeMarketLoadCompleted1);
                 mobject.GetDerivativeMarketLoadCompleted -= new EventHandler<GetDerivativeMarketLoadCompletedEventArgs>(mClient_GetDerivativeMarketLoadCompleted11);

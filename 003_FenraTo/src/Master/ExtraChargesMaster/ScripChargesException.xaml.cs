@@ -162,11 +162,11 @@ namespace FenraTo.Master.ExtraChargesMaster
             {                
                 locontract = ServiceFactory.CreateDayToDayClient();
                 locontract.RoleCheckAsync("SCRIPCHARGESEXCEPTION", "SCRIPCHARGESEXCEPTION", "SCRIPCHARGESEXCEPTION");
-                locontract.RoleCheckCompleted +=new EventHandler<RoleCheckCompletedEventArgs>(locontract_RoleCheckCompleted);
+                locontract.RoleCheckCompleted +=new EventHandler<DayToDayProxy.RoleCheckCompletedEventArgs>(locontract_RoleCheckCompleted);
             }            
         }
 
-        private void locontract_RoleCheckCompleted(object sender, RoleCheckCompletedEventArgs e)
+        private void locontract_RoleCheckCompleted(object sender, DayToDayProxy.RoleCheckCompletedEventArgs e)
         {
             try
             {

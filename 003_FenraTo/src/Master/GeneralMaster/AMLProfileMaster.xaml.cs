@@ -263,7 +263,7 @@ namespace FenraTo.Master.GeneralMaster
             else
                 MessageHelper.Show("No Records found for Print.");
         }
-        private void mobject_getAMLDosFileCompleted(object sender, getAMLDosFileCompletedEventArgs e1)
+        private void mobject_getAMLDosFileCompleted(object sender, ReportDataProxy.getAMLDosFileCompletedEventArgs e1)
         {
             // The print dialog is closed before the result is inspected, so it closes whether or
             // not the request succeeded.

@@ -774,13 +774,13 @@ namespace FenraTo.Master.GeneralMaster
             }
         }
 
-        void objService_getChequeDosFileCompleted(object sender, getChequeDosFileCompletedEventArgs e1)
+        void objService_getChequeDosFileCompleted(object sender, ReportDataProxy.getChequeDosFileCompletedEventArgs e1)
         {
             // The print window is closed and busy cleared before the result is checked, so the
             // user gets control back on failure too.
             ChqBookMasterPrint.Close();
             biPrintPropertiesView.IsBusy = false;
-            objService.getChequeDosFileCompleted -= new EventHandler<getChequeDosFileCompletedEventArgs>(objService_getChequeDosFileCompleted);
+            objService.getChequeDosFileCompleted -= new EventHandler<ReportDataProxy.getChequeDosFileCompletedEventArgs>(objService_getChequeDosFileCompleted);
 
             // UserState carries the output choice given to getChequeDosFileAsync. It decides
             // between the in-app report and PrintFactory output.
@@ -1123,7 +1123,7 @@ namespace FenraTo.Master.GeneralMaster
                 {
                     var str = Convert.ToString(CurrentCompany.CRUNDATE) + "|" + Convert.ToString(CurrentCompany.CRUNTIME);
                     objService = ServiceFactory.CreateMyReportsClient();
-                    objService.getChequeDosFileCompleted += new EventHandler<getChequeDosFileCompletedEventArgs>(objService_getChequeDosFileCompleted);
+                    objService.getChequeDosFileCompleted += new EventHandler<ReportDataProxy.getChequeDosFileCompletedEventArgs>(objService_getChequeDosFileCompleted);
                     objService.getChequeDosFileAsync(cOutputFileName + "~" + str, tnNoOfCopies, tcCompnayName, tcAction, vUserState);
                 }
                 catch (Exception ex)
@@ -1206,7 +1206,7 @@ namespace FenraTo.Master.GeneralMaster
             if (objService != null)
             {
                 objService.Abort();
-                objService.getChequeDosFileCompleted -= new EventHandler<getChequeDosFileCompletedEventArgs>(objService_getChequeDosFileCompleted);
+                objService.getChequeDosFileCompleted -= new EventHandler<ReportDataProxy.getChequeDosFileCompletedEventArgs>(objService_getChequeDosFileCompleted);
             }
             objService = null;
             ctxtBankCode.KeyDown -= new KeyEventHandler(ctxtBankCode_KeyDown);

@@ -1131,7 +1131,7 @@ namespace FenraTo.Master.GeneralMaster
                     // Run date and time are joined with "|" and appended to the file name after
                     // "~", giving "name~date|time" as one argument to the report service.
                     RunDateTime = Convert.ToString(CurrentCompany.CRUNDATE) + '|' + Convert.ToString(CurrentCompany.CRUNTIME);
-                    objService.getCTCLDosFileCompleted += new EventHandler<getCTCLDosFileCompletedEventArgs>(objService_getCTCLDosFileCompleted);
+                    objService.getCTCLDosFileCompleted += new EventHandler<ReportDataProxy.getCTCLDosFileCompletedEventArgs>(objService_getCTCLDosFileCompleted);
                     // The selected output is passed both as the action and as the user state, so
                     // the completion handler can branch on the same text.
                     objService.getCTCLDosFileAsync(cOutputFileName + '~' + RunDateTime, tnNoOfCopies, tcCompnayName, tcAction, vUserState);
@@ -1244,12 +1244,12 @@ namespace FenraTo.Master.GeneralMaster
         #region Print Completed
 
         /*Print On Window*/
-        private void objService_getCTCLDosFileCompleted(object sender, getCTCLDosFileCompletedEventArgs e1)
+        private void objService_getCTCLDosFileCompleted(object sender, ReportDataProxy.getCTCLDosFileCompletedEventArgs e1)
         {
             IsLoading = false;
             // The print window is closed as soon as any result arrives, success or error.
             CTCLPrintFile.Close();
-            objService.getCTCLDosFileCompleted -= new EventHandler<getCTCLDosFileCompletedEventArgs>(objService_getCTCLDosFileCompleted);
+            objService.getCTCLDosFileCompleted -= new EventHandler<ReportDataProxy.getCTCLDosFileCompletedEventArgs>(objService_getCTCLDosFileCompleted);
             // Window Preview unzips the XML and builds the report locally from the zip name
             // without the ".zip" suffix. The other outputs hand the zip stream to PrintFactory.
             if (e1.UserState.Equals("Window Preview"))
@@ -1557,7 +1557,7 @@ namespace FenraTo.Master.GeneralMaster
             if (objService != null)
             {
                 objService.Abort();
-                objService.getCTCLDosFileCompleted -= new EventHandler<getCTCLDosFileCompletedEventArgs>(objService_getCTCLDosFileCompleted);
+                objService.getCTCLDosFileCompleted -= new EventHandler<ReportDataProxy.getCTCLDosFileCompletedEventArgs>(objService_getCTCLDosFileCompleted);
                 objService = null;
             }
             if (_AddonProxy != null)

@@ -329,7 +329,7 @@ namespace FenraTo.Master.GeneralMaster
                     string UserInfoCrunDateAndTime = Convert.ToString(CurrentCompany.CRUNDATE) + "|" + Convert.ToString(CurrentCompany.CRUNTIME);
 
                     objService = ServiceFactory.CreateMyReportsClient();
-                    objService.getHolidayDosFileCompleted += new EventHandler<getHolidayDosFileCompletedEventArgs>(objService_getHolidayDosFileCompleted);
+                    objService.getHolidayDosFileCompleted += new EventHandler<ReportDataProxy.getHolidayDosFileCompletedEventArgs>(objService_getHolidayDosFileCompleted);
                     // The output file name and the run date and time travel as one string, e.g.
                     // "HOLIDAY~<run date>|<run time>", so "~" and "|" must not appear in the file
                     // name. The last argument is the async user state, which the completion
@@ -820,7 +820,7 @@ namespace FenraTo.Master.GeneralMaster
             }
         }
 
-        void objService_getHolidayDosFileCompleted(object sender, getHolidayDosFileCompletedEventArgs e1)
+        void objService_getHolidayDosFileCompleted(object sender, ReportDataProxy.getHolidayDosFileCompletedEventArgs e1)
         {
             if (HolidayMasterPrint != null) HolidayMasterPrint.Close();   
             // Detached on arrival for the same reason as the master client: getHoliday attaches a

@@ -345,7 +345,7 @@ namespace FenraTo.Master.GeneralMaster
                     // string.
                     RunDateTime = Convert.ToString(CurrentCompany.CRUNDATE) + "|" + Convert.ToString(CurrentCompany.CRUNTIME);
                     objService = ServiceFactory.CreateMyReportsClient();
-                    objService.getInvestorDosFileCompleted += new EventHandler<getInvestorDosFileCompletedEventArgs>(objService_getInvestorDosFileCompleted);
+                    objService.getInvestorDosFileCompleted += new EventHandler<ReportDataProxy.getInvestorDosFileCompletedEventArgs>(objService_getInvestorDosFileCompleted);
                     objService.getInvestorDosFileAsync(cOutputFileName + "~" + RunDateTime, tnNoOfCopies, tcCompnayName, tcAction, vUserState);
                 }
             }
@@ -785,7 +785,7 @@ namespace FenraTo.Master.GeneralMaster
 
         #region mclient_Events
         #region objService_getInvestorDosFileCompleted
-        void objService_getInvestorDosFileCompleted(object sender, getInvestorDosFileCompletedEventArgs e1)
+        void objService_getInvestorDosFileCompleted(object sender, ReportDataProxy.getInvestorDosFileCompletedEventArgs e1)
         {
             // The print options window closes as soon as any reply arrives, whatever the outcome.
             InvestGrpMastPrint.Close();
@@ -992,7 +992,7 @@ namespace FenraTo.Master.GeneralMaster
             if (objService != null)
             {
                 objService.Abort();
-                objService.getInvestorDosFileCompleted -= new EventHandler<getInvestorDosFileCompletedEventArgs>(objService_getInvestorDosFileCompleted);
+                objService.getInvestorDosFileCompleted -= new EventHandler<ReportDataProxy.getInvestorDosFileCompletedEventArgs>(objService_getInvestorDosFileCompleted);
             }
 
             objService = null;

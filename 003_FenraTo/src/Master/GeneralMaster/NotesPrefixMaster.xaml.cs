@@ -496,7 +496,7 @@ namespace FenraTo.Master.GeneralMaster
                     string WinArguments = Convert.ToString(CurrentCompany.CRUNDATE) + "|" + Convert.ToString(CurrentCompany.CRUNTIME);
 
                     objService = ServiceFactory.CreateMyReportsClient();
-                    objService.getNotesDosFileCompleted += new EventHandler<getNotesDosFileCompletedEventArgs>(objService_getNotesDosFileCompleted);
+                    objService.getNotesDosFileCompleted += new EventHandler<ReportDataProxy.getNotesDosFileCompletedEventArgs>(objService_getNotesDosFileCompleted);
                     objService.getNotesDosFileAsync(cOutputFileName + "~" + WinArguments, tnNoOfCopies, tcCompnayName, tcAction, vUserState);
                 }
             }
@@ -706,10 +706,10 @@ namespace FenraTo.Master.GeneralMaster
                 ccboExchange.Focus();
             });
         }
-        private void objService_getNotesDosFileCompleted(object sender, getNotesDosFileCompletedEventArgs e1)
+        private void objService_getNotesDosFileCompleted(object sender, ReportDataProxy.getNotesDosFileCompletedEventArgs e1)
         {
             IsLoading = false;
-            objService.getNotesDosFileCompleted -= new EventHandler<getNotesDosFileCompletedEventArgs>(objService_getNotesDosFileCompleted);
+            objService.getNotesDosFileCompleted -= new EventHandler<ReportDataProxy.getNotesDosFileCompletedEventArgs>(objService_getNotesDosFileCompleted);
             if (DeCompressor.ErrorHandle(e1.Error, ""))
             {
 
@@ -1117,7 +1117,7 @@ namespace FenraTo.Master.GeneralMaster
             if (objService != null)
             {
                 objService.Abort();
-                objService.getNotesDosFileCompleted -= new EventHandler<getNotesDosFileCompletedEventArgs>(objService_getNotesDosFileCompleted);
+                objService.getNotesDosFileCompleted -= new EventHandler<ReportDataProxy.getNotesDosFileCompletedEventArgs>(objService_getNotesDosFileCompleted);
                 objService = null;
             }
             ccboExchange.KeyDown -= new KeyEventHandler(ccboExchange_KeyDown);

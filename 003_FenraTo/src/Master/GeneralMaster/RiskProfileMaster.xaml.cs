@@ -322,7 +322,7 @@ namespace FenraTo.Master.GeneralMaster
                 objService = ServiceFactory.CreateMyReportsClient(); 
                 // Unsubscribed again in the completion handler, so each print request has exactly
                 // one live subscription.
-                objService.getRiskProfileDosFileCompleted += new EventHandler<getRiskProfileDosFileCompletedEventArgs>(objService_getRiskProfileDosFileCompleted);
+                objService.getRiskProfileDosFileCompleted += new EventHandler<ReportDataProxy.getRiskProfileDosFileCompletedEventArgs>(objService_getRiskProfileDosFileCompleted);
                 objService.getRiskProfileDosFileAsync(cOutputFileName + "~" + RunDateTime, tnNoOfCopies, tcCompnayName, tcAction, vUserState);
             }
             catch (Exception ex)
@@ -636,11 +636,11 @@ namespace FenraTo.Master.GeneralMaster
         /// </summary>
         /// <param name="sender"></param>
         /// <param name="e1"></param>
-        void objService_getRiskProfileDosFileCompleted(object sender, getRiskProfileDosFileCompletedEventArgs e1)
+        void objService_getRiskProfileDosFileCompleted(object sender, ReportDataProxy.getRiskProfileDosFileCompletedEventArgs e1)
         {
             // The dialog is closed before the result is checked, so it closes on failure too.
             RiskProfilePrint.Close();
-            objService.getRiskProfileDosFileCompleted -= new EventHandler<getRiskProfileDosFileCompletedEventArgs>(objService_getRiskProfileDosFileCompleted);
+            objService.getRiskProfileDosFileCompleted -= new EventHandler<ReportDataProxy.getRiskProfileDosFileCompletedEventArgs>(objService_getRiskProfileDosFileCompleted);
 
             // For Window Preview, e1.Error is never checked and the busy flag is cleared before
             // the result is used.
@@ -823,7 +823,7 @@ namespace FenraTo.Master.GeneralMaster
             if (objService != null)
             {
                 objService.Abort();
-                objService.getRiskProfileDosFileCompleted -= new EventHandler<getRiskProfileDosFileCompletedEventArgs>(objService_getRiskProfileDosFileCompleted);
+                objService.getRiskProfileDosFileCompleted -= new EventHandler<ReportDataProxy.getRiskProfileDosFileCompletedEventArgs>(objService_getRiskProfileDosFileCompleted);
                 objService = null;
             }
 

@@ -701,7 +701,7 @@ namespace FenraTo.Master.GeneralMaster
                     return;
                 }
                 mVovSereMaster = ServiceFactory.CreateMasterClient();
-                mVovSereMaster.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mClientlist_getClientlisttableCompleted);
+                mVovSereMaster.getClientlisttableCompleted += new EventHandler<MasterProxy.getClientlisttableCompletedEventArgs>(mClientlist_getClientlisttableCompleted);
                 mVovSereMaster.getClientlisttableAsync(ctxtBankcode.Text);
             }
             else
@@ -1181,7 +1181,7 @@ namespace FenraTo.Master.GeneralMaster
             }
         }
 
-        private void mClientlist_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        private void mClientlist_getClientlisttableCompleted(object sender, MasterProxy.getClientlisttableCompletedEventArgs e)
         {
             try
             {
