@@ -1,18 +1,8 @@
-using AddonComposer;
 using AppControls;
 using DevExpress.Xpf.Data;
-using LD.Entities;
 using TalteTra;
-using LD.Model;
-using LD.Model.Report;
-using SolvoRa;
-using LD_Main.LDModuleCompositionService;
+using Model;
 using FenraTo.ReportDataProxy;
-using LDMain.ReportSchedularProxy;
-using ModuleConstants;
-using ModuleIntialization;
-using MultipleInheritance;
-using ProductComposer;
 using Serialization;
 using System;
 using System.Collections.Generic;
@@ -103,9 +93,6 @@ namespace FenraTo.SystemSupport
             return strInnerQuery;
         }
 
-        string Contractclientcode = string.Empty;
-
-        int contractangleselection = 1;
         public bool IsLedgerTableUsed { get; set; }
 
         public string CreateQueryForFinanceFilter()
@@ -489,7 +476,7 @@ namespace FenraTo.SystemSupport
                         _ReportProgressDuplexProxy = ServiceFactory.CreateReportProgressServiceClient();
                         _ReportProgressDuplexProxy.GeneratePdfCompleted += new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(proxy_GeneratePdfCompleted);
                         _ReportProgressDuplexProxy.GeneratePdfAsync(xmlFile,
-                        passingdate.Date.ToString("dd/MMM/yyyy"), filepath, AlternateColor, tnMergedRelease, strAppendParamter, VFinance, tnGSTContract, "", 1, tnClearingContractReport, "", "", "", "", "", "");
+                        param.dttransdate.Date.ToString("dd/MMM/yyyy"), filepath, AlternateColor, tnMergedRelease, strAppendParamter, VFinance, tnGSTContract, "", 1, tnClearingContractReport, "", "", "", "", "", "");
                         ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(proxy_PdfGeneratedCountReceived);
                         ServiceFactory.PdfGeneratedCountReceived += new ServiceFactory.PdfGeneratedCountRecd(proxy_PdfGeneratedCountReceived);
 

@@ -1,12 +1,8 @@
 using AppControls;
-using LD.Model.DevxModel;
-using LD.Model;
-using LDMain.ClientMasterRef;
 using FenraTo.CustomControl;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.ReportProgressDuplexProxy;
-using LDMain.ReportProgressProxy;
 using Model;
 using System;
 using System.Collections.Generic;
@@ -23,7 +19,7 @@ using System.Windows.Media.Animation;
 
 namespace FenraTo.SystemSupport
 {
-	public partial class SendEmailMain : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+	public partial class SendEmailMain : BaseControl, IBaseControl, IComponentConnector
 	{
 		private void DuplexInitialMrgin_PDFCompleted(object sender, EventArgs e)
 		{

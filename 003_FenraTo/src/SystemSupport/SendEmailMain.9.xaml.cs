@@ -15,20 +15,18 @@ using DevExpress.Xpf.Docking;
 using AppControls;
 
 
-using FenraTo.SystemSupport.Printreport.Model;
 using System.ServiceModel;
 using FenraTo.MasterProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportProgressDuplexProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.DataProxy;
 using FenraTo.SystemSupportProxy;
 
 #endregion
 
 namespace FenraTo.SystemSupport
 {
-    public partial class SendEmailMain : AppControls.BaseControl, AppControls.IBaseControl, IComponentConnector, IStyleConnector
+    public partial class SendEmailMain : AppControls.BaseControl, AppControls.IBaseControl, IComponentConnector
     {
         /// <summary>
         /// Tears the screen down on close. Each service client has its completion handlers removed
@@ -287,7 +285,6 @@ namespace FenraTo.SystemSupport
 			Contractclientcode = null;
 			ContractCount = 0;
 			cpmrvalue = 0;
-			dailymultidata = null;
 			dematclientcode = null;
 			DematCount = 0;
 			DematFinCount = 0;

@@ -3,7 +3,6 @@ using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Editors;
 using TalteTra;
 using FenraTo.AddonProxy;
-using SolvoRa.Common;
 using FenraTo.Common;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;
@@ -730,7 +729,7 @@ namespace FenraTo.SystemSupport.ExportData
             }
         }
 
-        void _MainReportProxy_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        void _MainReportProxy_getSettlementmasterCompleted(object sender, MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
             _MainReportProxy.getSettlementmasterCompleted -= _MainReportProxy_getSettlementmasterCompleted;
             IsLoading = false;
@@ -939,7 +938,7 @@ namespace FenraTo.SystemSupport.ExportData
             if (_MainReportProxy != null)
             {
                 _MainReportProxy.Abort();
-                _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
+                _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<MainReportProxy.getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
                 _MainReportProxy = null;
             }
 

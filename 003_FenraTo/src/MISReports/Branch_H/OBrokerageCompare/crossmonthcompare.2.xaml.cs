@@ -5,8 +5,6 @@ using AppControls;
 using DevExpress.Xpf.Grid;
 using TalteTra;
 using Microsoft.Win32;
-using MessageBox = AppControls.MessageBox;
-using DetailDescriptor = AppControls.DetailDescriptor;
 using System.Windows.Controls;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.LayoutControl;
@@ -18,7 +16,7 @@ using DevExpress.Xpf.Editors;
 
 namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
 {
-    public partial class CrossMonthCompare : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+    public partial class CrossMonthCompare : BaseControl, IBaseControl
     {
         /// <summary>
         /// Builds the result grid layout for the current OptionType and, for ClientBrok1274, the
