@@ -13,7 +13,6 @@ using Timer = System.Timers.Timer;
 using System.Management;
 using System.Windows.Media.Animation;
 using DevExpress.Xpf.Ribbon;
-using static AppControls.Enums;
 using DataSet = System.Data.DataSet;
 using DevExpress.XtraPrinting;
 

@@ -1002,7 +1002,7 @@ namespace FenraTo.Master
         /// <summary>
         /// Page 0 is ignored. Any other page number loads the record at that position.
         /// </summary>
-        private void myPager_PagerIndexChanged(object sender, DataPagerPageIndexChangedEventArgs e)
+        private void myPager_PagerIndexChanged(object sender, DevExpress.Xpf.Editors.DataPager.DataPagerPageIndexChangedEventArgs e)
         {
             if (e.NewValue != 0)
             {

@@ -25,7 +25,7 @@ namespace FenraTo.Master.BrokerageMaster
     using DevExpress.XtraReports.Parameters;
     using DevExpress.XtraReports.UI;
     using DevExpress.Xpf.Bars;
-    using SolvoRa;
+    using FenraTo;
     using AppControls;
     using DevExpress.Xpf.Editors;
     using DevExpress.Mvvm.Native;

@@ -277,7 +277,7 @@ namespace FenraTo.Master.ExtraChargesMaster
         }
 
 
-        private void leChargesCode_PopupClosed(object sender, ClosePopupEventArgs e)
+        private void leChargesCode_PopupClosed(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
         {
             try
             {

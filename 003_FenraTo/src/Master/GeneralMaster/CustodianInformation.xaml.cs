@@ -17,7 +17,7 @@ using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using Model;
-using SolvoRa;
+using FenraTo;
 namespace FenraTo.Master.GeneralMaster
 {
     public partial class CustodianInformation : BaseControl, IBaseControl
