@@ -47,7 +47,6 @@ using FenraTo.AddonProxy;
 using System.Windows.Markup;
 
 using System.Windows.Media.Effects;
-using static FenraTo.Master.TradeAndOtherProcess;
 using System.ServiceModel.Security.Tokens;
 using System.Security.Claims;
 using System.Runtime.Remoting.Messaging;
