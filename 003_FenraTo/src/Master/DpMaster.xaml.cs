@@ -1527,9 +1527,9 @@ namespace FenraTo.Master
             spnNosCopy.spnNoCpy.Increment = 1;
             if (((System.Collections.IList)this.cboSlctOtput.cboSelectOutput.ItemsSource).Count > 0)
             {
-                _MainList = new List<tblld>();
-                _MainList = (List<tblld>)this.cboSlctOtput.cboSelectOutput.ItemsSource;
-                mobj = this.cboSlctOtput.cboSelectOutput.ItemsSource as List<tblld>;
+                _MainList = new List<Model.tblld>();
+                _MainList = (List<Model.tblld>)this.cboSlctOtput.cboSelectOutput.ItemsSource;
+                mobj = this.cboSlctOtput.cboSelectOutput.ItemsSource as List<Model.tblld>;
                 mobj = (from obj in _MainList where obj.Str1 != "Screen" select obj).ToList();
                 this.cboSlctOtput.cboSelectOutput.ItemsSource = mobj;
             }
@@ -2040,8 +2040,8 @@ namespace FenraTo.Master
         List<DpMasterSC> DpList = null;
         List<DpMasterSC> mDp = null;
         List<DpMasterSC> DpMast = null;
-        List<tblld> _MainList = null;
-        List<tblld> mobj = null;
+        List<Model.tblld> _MainList = null;
+        List<Model.tblld> mobj = null;
         List<getExchangemaster> _listExchange = null;
         List<DpInternalCode> mDpIcode = null;
         DpMasterSC oSelectedDp = null;

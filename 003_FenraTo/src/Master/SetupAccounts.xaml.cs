@@ -1303,7 +1303,7 @@ namespace FenraTo.Master
             List<ListContainer> loGetSetupAccounts = null;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out loGetSetupAccounts, true))
             {
-                List<tblld> lnTransactionNo = DeCompressor.Execute<List<tblld>>(loGetSetupAccounts[0].ListItem);
+                List<Model.tblld> lnTransactionNo = DeCompressor.Execute<List<Model.tblld>>(loGetSetupAccounts[0].ListItem);
                 loBrowse22.Add(new GetSetupAccountsDetails { BankName = string.Empty, BANKACCOUNTNUMBER = string.Empty, BANKACCOUNTTYPE = "Savings", BANKBRANCHCODE = string.Empty, MICRBANKCODE = string.Empty, POWEROFATTORNEY = "N", ADDDEL = string.Empty, BANKCODE = string.Empty, CMSBANK = string.Empty ,DEFAULTMODE = string.Empty, TRANSACTIONNO = 0 , IFSCCODE= string.Empty });
                 GrConSetupAccounts.ItemsSource = loBrowse22;
                 GrConSetupAccounts.View.CommitEditing();
@@ -1326,10 +1326,10 @@ namespace FenraTo.Master
                 #region Combo Bank Account Type
 
                 ComboBoxEditSettings repositoryComboBankAccType = new ComboBoxEditSettings();
-                List<tblld> loAccountTypesLoaded = new List<tblld>();
-                loAccountTypesLoaded.Add(new tblld { Str1 = "Current" });
-                loAccountTypesLoaded.Add(new tblld { Str1 = "Savings" });
-                loAccountTypesLoaded.Add(new tblld { Str1 = "Others" });
+                List<Model.tblld> loAccountTypesLoaded = new List<Model.tblld>();
+                loAccountTypesLoaded.Add(new Model.tblld { Str1 = "Current" });
+                loAccountTypesLoaded.Add(new Model.tblld { Str1 = "Savings" });
+                loAccountTypesLoaded.Add(new Model.tblld { Str1 = "Others" });
 
                 repositoryComboBankAccType.ImmediatePopup = true;
                 repositoryComboBankAccType.AutoComplete = true;
@@ -1342,9 +1342,9 @@ namespace FenraTo.Master
                 #region Combo POA
 
                 ComboBoxEditSettings CmbPOArepositorycombobox = new ComboBoxEditSettings();
-                List<tblld> loPOAloaded = new List<tblld>();
-                loPOAloaded.Add(new tblld { Str1 = "Y" });
-                loPOAloaded.Add(new tblld { Str1 = "N" });
+                List<Model.tblld> loPOAloaded = new List<Model.tblld>();
+                loPOAloaded.Add(new Model.tblld { Str1 = "Y" });
+                loPOAloaded.Add(new Model.tblld { Str1 = "N" });
                 CmbPOArepositorycombobox.ImmediatePopup = true;
                 CmbPOArepositorycombobox.AutoComplete = true;
                 CmbPOArepositorycombobox.ItemsSource = loPOAloaded;
@@ -1615,10 +1615,10 @@ namespace FenraTo.Master
                         #region Combo Bank Account Type
 
                         ComboBoxEditSettings repositoryComboBankAccType = new ComboBoxEditSettings();
-                        List<tblld> loAccountTypesLoaded = new List<tblld>();
-                        loAccountTypesLoaded.Add(new tblld { Str1 = "Current" });
-                        loAccountTypesLoaded.Add(new tblld { Str1 = "Savings" });
-                        loAccountTypesLoaded.Add(new tblld { Str1 = "Others" });
+                        List<Model.tblld> loAccountTypesLoaded = new List<Model.tblld>();
+                        loAccountTypesLoaded.Add(new Model.tblld { Str1 = "Current" });
+                        loAccountTypesLoaded.Add(new Model.tblld { Str1 = "Savings" });
+                        loAccountTypesLoaded.Add(new Model.tblld { Str1 = "Others" });
 
                         repositoryComboBankAccType.ImmediatePopup = true;
                         repositoryComboBankAccType.AutoComplete = true;
@@ -1631,9 +1631,9 @@ namespace FenraTo.Master
                         #region Combo POA
 
                         ComboBoxEditSettings CmbPOArepositorycombobox = new ComboBoxEditSettings();
-                        List<tblld> loPOAloaded = new List<tblld>();
-                        loPOAloaded.Add(new tblld { Str1 = "Y" });
-                        loPOAloaded.Add(new tblld { Str1 = "N" });
+                        List<Model.tblld> loPOAloaded = new List<Model.tblld>();
+                        loPOAloaded.Add(new Model.tblld { Str1 = "Y" });
+                        loPOAloaded.Add(new Model.tblld { Str1 = "N" });
                         CmbPOArepositorycombobox.ImmediatePopup = true;
                         CmbPOArepositorycombobox.AutoComplete = true;
                         CmbPOArepositorycombobox.ItemsSource = loPOAloaded;

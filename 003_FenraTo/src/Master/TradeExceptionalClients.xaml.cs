@@ -64,8 +64,8 @@ namespace FenraTo.Master
         List<getExchangemaster> lstExchange = null;
         private System.Collections.Generic.List<BankRecoImportSC> loSelect = null;
         private List<TerminalEntity> _List = null;
-        private List<tblld> lstFileType = new List<tblld>();
-        private List<tblld> lstFileType1 = new List<tblld>();
+        private List<Model.tblld> lstFileType = new List<Model.tblld>();
+        private List<Model.tblld> lstFileType1 = new List<Model.tblld>();
         private List<BankrecolookupSC> _bankcode = null;
 
         private App app = (App)Application.Current;

@@ -60,9 +60,9 @@ namespace FenraTo.Master.BrokerageMaster
         string lcBrokCode = string.Empty;
         bool llNewRow = false;
         public List<GetTurnOverBrokerage> loTurnOverBrok = null;
-        List<tblld> loSubscriptionInterval = new List<tblld>();
-        List<tblld> loTurnOverCalculation = new List<tblld>();
-        List<tblld> loTurnOverInterval = new List<tblld>();
+        List<Model.tblld> loSubscriptionInterval = new List<Model.tblld>();
+        List<Model.tblld> loTurnOverCalculation = new List<Model.tblld>();
+        List<Model.tblld> loTurnOverInterval = new List<Model.tblld>();
 
         
         string CurrCRUDState = string.Empty;

@@ -25,7 +25,6 @@ namespace FenraTo.Master.BrokerageMaster
     using DevExpress.XtraReports.Parameters;
     using DevExpress.XtraReports.UI;
     using DevExpress.Xpf.Bars;
-    using FenraTo;
     using AppControls;
     using DevExpress.Xpf.Editors;
     using DevExpress.Mvvm.Native;
@@ -65,9 +64,9 @@ namespace FenraTo.Master.BrokerageMaster
 
         public List<Model.GetTurnOverBrokerage> loTurnOverBrok;
 
-        List<tblld> loSubscriptionInterval = new List<tblld>();
-        List<tblld> loTurnOverCalculation = new List<tblld>();
-        List<tblld> loTurnOverInterval = new List<tblld>();
+        List<Model.tblld> loSubscriptionInterval = new List<Model.tblld>();
+        List<Model.tblld> loTurnOverCalculation = new List<Model.tblld>();
+        List<Model.tblld> loTurnOverInterval = new List<Model.tblld>();
         string CurrCRUDState = string.Empty;
 
         MasterServiceClient mClient = null;
@@ -1045,7 +1044,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
         }
 
-        private void GrConTOBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConTOBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
 
             var view = sender as TableView;

@@ -58,7 +58,7 @@ namespace FenraTo.Master.ExtraChargesMaster
         PostingAccountDetailSC PostingAccountDetlSC = null;
 
         List<ListContainer> mListContainer = null;
-        List<tblld> pics1 = null;
+        List<Model.tblld> pics1 = null;
 
         SearchBox mBrowseBox = new SearchBox();
         SearchBox mExcelBox = new SearchBox();
@@ -573,10 +573,10 @@ namespace FenraTo.Master.ExtraChargesMaster
                         {
                             pics1 = null;
                             pics1 = (from xmldata in XDocument.Load(sr).Root.Descendants("Ldtbl")
-                                     select new tblld
+                                     select new Model.tblld
                                      {
                                          Str1 = (string)xmldata.Element("STR1") ?? " "
-                                     }).ToList<tblld>();
+                                     }).ToList<Model.tblld>();
                             if (pics1.Count() > 0)
                             {
                                 mClient = ServiceFactory.CreateMasterClient();

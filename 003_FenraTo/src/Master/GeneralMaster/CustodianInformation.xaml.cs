@@ -16,8 +16,8 @@ using FenraTo;
 using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
+using FenraTo.AddonProxy;
 using Model;
-using FenraTo;
 namespace FenraTo.Master.GeneralMaster
 {
     public partial class CustodianInformation : BaseControl, IBaseControl

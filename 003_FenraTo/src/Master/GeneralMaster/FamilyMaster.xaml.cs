@@ -92,7 +92,7 @@ namespace FenraTo.Master.GeneralMaster
         MasterProxy.MasterServiceClient mClient = null;
         List<GetBranchMaster> loBrnMst = new List<GetBranchMaster>();
         List<GetBranchMaster> loDomcile = new List<GetBranchMaster>();
-        List<tblld> repOutput = new List<tblld>();
+        List<Model.tblld> repOutput = new List<Model.tblld>();
         List<FullFamilyMaster> loFmailyMst;
         List<string> RolesDet = new List<string>();
 
@@ -193,8 +193,8 @@ namespace FenraTo.Master.GeneralMaster
             OpnTypeCombo.ValueMember = "Flag";
             OpnTypeCombo.AutoComplete = true;
 
-            repOutput.Add(new tblld() { Str1 = "Alphabetical" });
-            repOutput.Add(new tblld() { Str1 = "Codewise" });
+            repOutput.Add(new Model.tblld() { Str1 = "Alphabetical" });
+            repOutput.Add(new Model.tblld() { Str1 = "Codewise" });
 
             if (app.lcLicVal == "QUAVOVEX-000001" || Helper.MyCondition())
                 txtFax.Mask = @"[/A-Z0-9$\ \[\] \-_.+!*'(),?:@=~#%^|;{}>// &quot;&lt;&gt;&amp;]{1,15}";

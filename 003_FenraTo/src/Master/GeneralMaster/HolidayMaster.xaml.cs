@@ -56,7 +56,7 @@ namespace FenraTo.Master.GeneralMaster
         List<getHolidayMaster> _listfinal = null;
         List<tbllds> lstShortcutInfo = new List<tbllds>();
         List<ListContainer> _listHoliday = new List<ListContainer>();
-        List<tblld> _MainList = new List<tblld>();
+        List<Model.tblld> _MainList = new List<Model.tblld>();
         List<getHolidayMaster> _listtemp = new List<getHolidayMaster>();
 
         DispatcherTimer _Timer = null;
@@ -227,8 +227,8 @@ namespace FenraTo.Master.GeneralMaster
             {
                 // Drops "Screen" from the output choices on this form. The list keeps every other
                 // entry.
-                _MainList = new List<tblld>();
-                _MainList = (List<tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;
+                _MainList = new List<Model.tblld>();
+                _MainList = (List<Model.tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;
                 _MainList = _MainList.Where(obj => obj.Str1 != "Screen").ToList();
                 cboSlctOtput.cboSelectOutput.ItemsSource = _MainList;
             }

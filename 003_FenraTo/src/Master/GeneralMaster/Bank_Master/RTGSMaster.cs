@@ -195,8 +195,8 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
         {
             if (((System.Collections.IList)cboSlctOtput.cboSelectOutput.ItemsSource).Count > 0)
             {
-                List<tblld> outputList = new List<tblld>();
-                outputList = (List<tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;
+                List<Model.tblld> outputList = new List<Model.tblld>();
+                outputList = (List<Model.tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;
                 outputList = outputList.Where(obj => obj.Str1 != "Screen").ToList();
                 cboSlctOtput.cboSelectOutput.ItemsSource = outputList;
                 outputList = null;
