@@ -1,14 +1,10 @@
 using AppControls;
 using TalteTra;
-using LDAddon.bll;
-using SolvoRa.MasterBusiness;
-using SolvoRa.Report;
 using FenraTo.AddonProxy;
 using FenraTo.ClientMaster.Helper;
 using FenraTo.CustomControl;
 using FenraTo.MasterProxy;
 using FenraTo.MISReportProxy;
-using LDMain.Report;
 using FenraTo.SystemSupportProxy;
 using FenraTo.UtilityServiceProxy;
 using Microsoft.Win32;
@@ -68,8 +64,8 @@ namespace FenraTo.Master
         List<getExchangemaster> lstExchange = null;
         private System.Collections.Generic.List<BankRecoImportSC> loSelect = null;
         private List<TerminalEntity> _List = null;
-        private List<tblld> lstFileType = new List<tblld>();
-        private List<tblld> lstFileType1 = new List<tblld>();
+        private List<Model.tblld> lstFileType = new List<Model.tblld>();
+        private List<Model.tblld> lstFileType1 = new List<Model.tblld>();
         private List<BankrecolookupSC> _bankcode = null;
 
         private App app = (App)Application.Current;
@@ -284,7 +280,7 @@ namespace FenraTo.Master
             mClient = ServiceFactory.CreateMasterClient();
             mClient.getProductMasterCompleted += mClient_getProductMasterCompleted;
             mClient.getProductMasterAsync("", null);
-            mClient.getMasterDetailsCompleted += new EventHandler<getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
+            mClient.getMasterDetailsCompleted += new EventHandler<MasterProxy.getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
             // 32 selects which master list the service returns; the completed handler decides how
             // it is used.
             mClient.getMasterDetailsAsync(32, string.Empty);

@@ -24,7 +24,6 @@ using FenraTo.CustomControl;
 using MyLocal = System.Windows.Controls;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
-using FenraTo.Web.Reports;
 using System.ComponentModel;
 using DevExpress.Xpf.Editors;
 using DevExpress.Data;
@@ -61,9 +60,9 @@ namespace FenraTo.Master.BrokerageMaster
         string lcBrokCode = string.Empty;
         bool llNewRow = false;
         public List<GetTurnOverBrokerage> loTurnOverBrok = null;
-        List<tblld> loSubscriptionInterval = new List<tblld>();
-        List<tblld> loTurnOverCalculation = new List<tblld>();
-        List<tblld> loTurnOverInterval = new List<tblld>();
+        List<Model.tblld> loSubscriptionInterval = new List<Model.tblld>();
+        List<Model.tblld> loTurnOverCalculation = new List<Model.tblld>();
+        List<Model.tblld> loTurnOverInterval = new List<Model.tblld>();
 
         
         string CurrCRUDState = string.Empty;
@@ -727,14 +726,14 @@ namespace FenraTo.Master.BrokerageMaster
 
             cRange = usrReporTurnOverBrokerage.rdAlpha.IsChecked == true ? "Alphabetical" : "CodeWise";
             mDos = ServiceFactory.CreateMyReportsClient();
-            mDos.GetDosTurnOverBrokerageCompleted += new EventHandler<GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
+            mDos.GetDosTurnOverBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
             mDos.GetDosTurnOverBrokerageAsync(lcBroker, _PrintOptionsSC.cFileName, lnReportCopies, _PrintOptionsSC.OutputIndex, cRange, "", tcOptionType, _PrintOptionsSC.PrintOption);
         }
 
-        void mDos_GetDosTurnOverBrokerageCompleted(object sender, GetDosTurnOverBrokerageCompletedEventArgs e)
+        void mDos_GetDosTurnOverBrokerageCompleted(object sender, ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs e)
         {
             IsLoading = false;
-            mDos.GetDosTurnOverBrokerageCompleted -= new EventHandler<GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
+            mDos.GetDosTurnOverBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
 
             if (e.UserState.Equals("Window Preview"))
             {
@@ -1899,7 +1898,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
             if (mDos != null)
             {
-                mDos.GetDosTurnOverBrokerageCompleted -= new EventHandler<GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
+                mDos.GetDosTurnOverBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
             }
             #endregion
 

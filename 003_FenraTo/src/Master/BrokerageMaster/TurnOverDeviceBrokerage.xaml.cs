@@ -16,19 +16,15 @@ namespace FenraTo.Master.BrokerageMaster
     using System.Windows.Markup;
     using System.Windows.Media.Animation;
     using FenraTo;
-    using LDMain.Web;
     using System.Windows.Threading;
     using DevExpress.Xpf.Editors.Settings;
     using DevExpress.Xpf.Printing;
     using TalteTra;
     using DevExpress.Xpf.Grid;
-    using TalteTra.Printing;
-    using SolvoRa.Report;
     using System.ComponentModel;
     using DevExpress.XtraReports.Parameters;
     using DevExpress.XtraReports.UI;
     using DevExpress.Xpf.Bars;
-    using SolvoRa;
     using AppControls;
     using DevExpress.Xpf.Editors;
     using DevExpress.Mvvm.Native;
@@ -68,9 +64,9 @@ namespace FenraTo.Master.BrokerageMaster
 
         public List<Model.GetTurnOverBrokerage> loTurnOverBrok;
 
-        List<tblld> loSubscriptionInterval = new List<tblld>();
-        List<tblld> loTurnOverCalculation = new List<tblld>();
-        List<tblld> loTurnOverInterval = new List<tblld>();
+        List<Model.tblld> loSubscriptionInterval = new List<Model.tblld>();
+        List<Model.tblld> loTurnOverCalculation = new List<Model.tblld>();
+        List<Model.tblld> loTurnOverInterval = new List<Model.tblld>();
         string CurrCRUDState = string.Empty;
 
         MasterServiceClient mClient = null;
@@ -702,14 +698,14 @@ namespace FenraTo.Master.BrokerageMaster
             int lnNoOfCopy = _PrintOptionsSC.OutputIndex == 0 || _PrintOptionsSC.OutputIndex == 1 ? Convert.ToInt32(_PrintOptionsSC.NoofCopies) : 1;
             string lcOrderby = usrReporTurnOverBrokerage.rdAlpha.IsChecked == true ? "Alphabetical" : "CodeWise";
             mDos = ServiceFactory.CreateMyReportsClient();
-            mDos.GetDosTurnOverBrokerageCompleted += new EventHandler<GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
+            mDos.GetDosTurnOverBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
             // The print option is passed as the user state so the completed handler can tell which
             // output was asked for.
             mDos.GetDosTurnOverBrokerageAsync(sqlstr1, _PrintOptionsSC.cFileName, lnNoOfCopy, _PrintOptionsSC.OutputIndex, lcOrderby, "", tcOptionType, _PrintOptionsSC.PrintOption);
 
         }
 
-        void mDos_GetDosTurnOverBrokerageCompleted(object sender, GetDosTurnOverBrokerageCompletedEventArgs e)
+        void mDos_GetDosTurnOverBrokerageCompleted(object sender, ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs e)
         {
             this.IsLoading = false;
             mDos.GetDosTurnOverBrokerageCompleted -= mDos_GetDosTurnOverBrokerageCompleted;
@@ -1048,7 +1044,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
         }
 
-        private void GrConTOBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConTOBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
 
             var view = sender as TableView;

@@ -13,9 +13,7 @@ using DevExpress.Xpf.Editors.DataPager;
 using DevExpress.Xpf.Grid;
 using Model;
 using FenraTo.MasterProxy;
-using Model.Helpers;
 using FenraTo.LDErrorWriter;
-using FenraTo.ReportGenerator;
 using FenraTo.ServiceReference1;
 using AppControls;
 using TalteTra;
@@ -164,11 +162,11 @@ namespace FenraTo.Master.ExtraChargesMaster
             {                
                 locontract = ServiceFactory.CreateDayToDayClient();
                 locontract.RoleCheckAsync("SCRIPCHARGESEXCEPTION", "SCRIPCHARGESEXCEPTION", "SCRIPCHARGESEXCEPTION");
-                locontract.RoleCheckCompleted +=new EventHandler<RoleCheckCompletedEventArgs>(locontract_RoleCheckCompleted);
+                locontract.RoleCheckCompleted +=new EventHandler<DayToDayProxy.RoleCheckCompletedEventArgs>(locontract_RoleCheckCompleted);
             }            
         }
 
-        private void locontract_RoleCheckCompleted(object sender, RoleCheckCompletedEventArgs e)
+        private void locontract_RoleCheckCompleted(object sender, DayToDayProxy.RoleCheckCompletedEventArgs e)
         {
             try
             {

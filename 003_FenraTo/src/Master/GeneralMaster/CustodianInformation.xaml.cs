@@ -16,10 +16,8 @@ using FenraTo;
 using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
-using LDMain.MasterResources;
-using SolvoRa.Resources;
+using FenraTo.AddonProxy;
 using Model;
-using SolvoRa;
 namespace FenraTo.Master.GeneralMaster
 {
     public partial class CustodianInformation : BaseControl, IBaseControl

@@ -20,23 +20,18 @@ using DevExpress.XtraReports.UI;
 using System.IO;
 using FenraTo;
 using FenraTo.MasterProxy;
-using FenraTo.LDMessageHelper;
 using Model;
 using AppControls;
 using DevExpress.XtraPrinting.Native;
 using System.Windows.Controls.Primitives;
 using FenraTo.CustomControl;
-using FenraTo.Web;
 using DevExpress.Xpf.RichEdit;
 using DevExpress.XtraExport.Helpers;
 using DevExpress.Data.Filtering;
-using ReportDesigner;
 using DevExpress.Xpf.Controls;
-using FenraTo.Web.Reports.Master.GeneralMaster;
 using FenraTo.ReportDataProxy;
 using System.Windows.Interactivity;
 using TalteTra;
-using TalteTra.EncryptANDDecrypt;
 #endregion
 
 namespace FenraTo.Master.GeneralMaster
@@ -61,7 +56,7 @@ namespace FenraTo.Master.GeneralMaster
         List<getHolidayMaster> _listfinal = null;
         List<tbllds> lstShortcutInfo = new List<tbllds>();
         List<ListContainer> _listHoliday = new List<ListContainer>();
-        List<tblld> _MainList = new List<tblld>();
+        List<Model.tblld> _MainList = new List<Model.tblld>();
         List<getHolidayMaster> _listtemp = new List<getHolidayMaster>();
 
         DispatcherTimer _Timer = null;
@@ -232,8 +227,8 @@ namespace FenraTo.Master.GeneralMaster
             {
                 // Drops "Screen" from the output choices on this form. The list keeps every other
                 // entry.
-                _MainList = new List<tblld>();
-                _MainList = (List<tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;
+                _MainList = new List<Model.tblld>();
+                _MainList = (List<Model.tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;
                 _MainList = _MainList.Where(obj => obj.Str1 != "Screen").ToList();
                 cboSlctOtput.cboSelectOutput.ItemsSource = _MainList;
             }
@@ -334,7 +329,7 @@ namespace FenraTo.Master.GeneralMaster
                     string UserInfoCrunDateAndTime = Convert.ToString(CurrentCompany.CRUNDATE) + "|" + Convert.ToString(CurrentCompany.CRUNTIME);
 
                     objService = ServiceFactory.CreateMyReportsClient();
-                    objService.getHolidayDosFileCompleted += new EventHandler<getHolidayDosFileCompletedEventArgs>(objService_getHolidayDosFileCompleted);
+                    objService.getHolidayDosFileCompleted += new EventHandler<ReportDataProxy.getHolidayDosFileCompletedEventArgs>(objService_getHolidayDosFileCompleted);
                     // The output file name and the run date and time travel as one string, e.g.
                     // "HOLIDAY~<run date>|<run time>", so "~" and "|" must not appear in the file
                     // name. The last argument is the async user state, which the completion
@@ -825,7 +820,7 @@ namespace FenraTo.Master.GeneralMaster
             }
         }
 
-        void objService_getHolidayDosFileCompleted(object sender, getHolidayDosFileCompletedEventArgs e1)
+        void objService_getHolidayDosFileCompleted(object sender, ReportDataProxy.getHolidayDosFileCompletedEventArgs e1)
         {
             if (HolidayMasterPrint != null) HolidayMasterPrint.Close();   
             // Detached on arrival for the same reason as the master client: getHoliday attaches a

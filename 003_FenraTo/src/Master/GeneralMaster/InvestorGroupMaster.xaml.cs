@@ -16,7 +16,6 @@ using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
 using LD;
 using TalteTra;
-using LD.MessageProvider;
 using FenraTo.CustomControl;
 using Microsoft.VisualBasic;
 using DevExpress.Xpf.LayoutControl;
@@ -31,7 +30,6 @@ using DevExpress.Xpf.Editors.Helpers;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Editors.Settings.Extension;
 using DevExpress.Xpf.Grid;
-using DXPrint;
 
 #endregion Using Directives
 
@@ -347,7 +345,7 @@ namespace FenraTo.Master.GeneralMaster
                     // string.
                     RunDateTime = Convert.ToString(CurrentCompany.CRUNDATE) + "|" + Convert.ToString(CurrentCompany.CRUNTIME);
                     objService = ServiceFactory.CreateMyReportsClient();
-                    objService.getInvestorDosFileCompleted += new EventHandler<getInvestorDosFileCompletedEventArgs>(objService_getInvestorDosFileCompleted);
+                    objService.getInvestorDosFileCompleted += new EventHandler<ReportDataProxy.getInvestorDosFileCompletedEventArgs>(objService_getInvestorDosFileCompleted);
                     objService.getInvestorDosFileAsync(cOutputFileName + "~" + RunDateTime, tnNoOfCopies, tcCompnayName, tcAction, vUserState);
                 }
             }
@@ -787,7 +785,7 @@ namespace FenraTo.Master.GeneralMaster
 
         #region mclient_Events
         #region objService_getInvestorDosFileCompleted
-        void objService_getInvestorDosFileCompleted(object sender, getInvestorDosFileCompletedEventArgs e1)
+        void objService_getInvestorDosFileCompleted(object sender, ReportDataProxy.getInvestorDosFileCompletedEventArgs e1)
         {
             // The print options window closes as soon as any reply arrives, whatever the outcome.
             InvestGrpMastPrint.Close();
@@ -994,7 +992,7 @@ namespace FenraTo.Master.GeneralMaster
             if (objService != null)
             {
                 objService.Abort();
-                objService.getInvestorDosFileCompleted -= new EventHandler<getInvestorDosFileCompletedEventArgs>(objService_getInvestorDosFileCompleted);
+                objService.getInvestorDosFileCompleted -= new EventHandler<ReportDataProxy.getInvestorDosFileCompletedEventArgs>(objService_getInvestorDosFileCompleted);
             }
 
             objService = null;

@@ -19,10 +19,8 @@ using FenraTo;
 using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
-using LDMain.Web.Reports.Master.GeneralMaster.BankMaster;
 using Model;
 using DevExpress.Xpf.Grid.Printing;
-using LDMain.Communication;
 using Xceed.Wpf.Toolkit;
 
 
@@ -197,8 +195,8 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
         {
             if (((System.Collections.IList)cboSlctOtput.cboSelectOutput.ItemsSource).Count > 0)
             {
-                List<tblld> outputList = new List<tblld>();
-                outputList = (List<tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;
+                List<Model.tblld> outputList = new List<Model.tblld>();
+                outputList = (List<Model.tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;
                 outputList = outputList.Where(obj => obj.Str1 != "Screen").ToList();
                 cboSlctOtput.cboSelectOutput.ItemsSource = outputList;
                 outputList = null;
