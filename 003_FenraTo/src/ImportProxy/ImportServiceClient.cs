@@ -1,5 +1,4 @@
 using System;
-using BLL = LD.BLL;
 using System.Windows;
 using System.Collections.Generic;
 
@@ -94,7 +93,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).GetImportHairCut(tcFilename, tcExchange, tdTransactionDate, tnImpTZScrip, lcmainfilename, tnApprovedScrip, tnmutualver, inapplytopledgescrips);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -128,7 +127,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getExchangeMaster();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -162,7 +161,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).Ftodinvar(tcFilename, tcOperation, tnAddpercentage, tnAddVarToCurrent);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -197,7 +196,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.BLLPaymentImport(CurrentUserObj).PaymentImport(_Result, tcOptionName, ref nBatchNo, PayDetFileName, icmainfilename, tcPayxmlFile, tlReversepayment, tbFileterd);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -231,7 +230,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportBankMICR(CurrentUserObj).GetImportHairCut(tcFilename);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -265,7 +264,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).GetImportPhysicalClient(tcFilename, tcfirmname);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -299,7 +298,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).getOdinwebcontactlist(tcfirmnumber, tcContactfile, tcBlankemailaddress, tcBlankmobilenumber, tdDateofbirth, tnEntiredate, tdStartdate, tdEnddate);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -333,7 +332,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).getOdin2faexport(tcFirmnumber, tnEntiredate, tdStartdate, tdEnddate, tnVendornumber, tnLoginLevel);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -367,7 +366,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).getFirmforODIN();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -401,7 +400,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllPaymentReqImport(CurrentUserObj).getPaymentRequestImport(tcFilename, tnIgnorepay, lcmainfilename);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -435,7 +434,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportPhysicalClient(CurrentUserObj).Bankmapping(tcFilename, tcFirmnumber, tcOdinResponsefile, tnIncludedormant, tcFormOption, tdStartdate, tdEnddate, tnOnlymodified);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -469,7 +468,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllClientUpdationMaster(CurrentUserObj).UpdateClientMaster(tcFileName, tcBulkUpdateOption, "");
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -503,7 +502,7 @@ namespace FenraTo.ImportProxy
                 {
                     ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getImpotSpiceReversal(tcFilename, tcOptionType, tcExchange, tcOperation, tcSegmentPer, tnSpanShot, tdTransDt);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -538,7 +537,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getDpDetails();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -574,7 +573,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                         mResult = new BLL.bllImportHairCut(CurrentUserObj).getPOARegistration(tcExchange, tcDpId, tcPOAId, tcSpicePOAFile, ref vFileDetail, tcOptionType, tcDDPIclient);
+                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -608,7 +607,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getRCBCLMaster();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -645,7 +644,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getRCBDLConversion(tcFilename, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcDepository, tcExchangeOperation, tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tcFiletoimport, ref vFileDetail, tdPayoutdate);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -683,9 +682,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getNSEPrnFile(tcFilename, tcExchangecode, 
-                            tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcExchangeOperation, tcFiletype, 
-                            tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tcCdslFiletoimport, tcNsdlFiletoImport, ref vFileDetail, tdPayoutdate);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -721,7 +718,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getARBDLConversion(tcFilename, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcDepository, tcExchangeOperation, tnDirectpayoutallocation, tcNsdlbooktype, tcCdslbooktype, tcFiletoimport, tdPayoutDate, ref vFileDetail);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -759,7 +756,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getNSESqOffConversion(tcFilename, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, tcBooktype, tcExchangeOperation, tnCreditcloseout, ref tcFileimport, ref vFileDetail, tnIgnoreStt);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -794,7 +791,7 @@ namespace FenraTo.ImportProxy
                 {
                       ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).CheckTradeRole(strRoleName);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -829,7 +826,7 @@ namespace FenraTo.ImportProxy
                 {
                      ImportService _ImportClient;
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getSeriesBankDetails();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -866,7 +863,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getExtBankFileInterface(tcFilename, tcSeries, tcBankcode, tcExchange, tcNarration1, tcNarration2, tcNarration3, tcNarration4, tnAngleselection, tnIgnoreThirdpartychq, tcFiletype, tcBanktype, tnProductcode, tcFiletoimport, ref vFileDetail, tcMainFilename, tnAccountnumberpluscode, tnPurpose);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -903,7 +900,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getBenInformation(tdBenStkDate, tnAngleSelection, tcFiletoimport, tnBenexchange, tcFirmfilter, vOptionType, tcExchange, ref vFileDetail);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -939,7 +936,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                     if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getFirmMaster();
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                            _ImportClient = ServiceFactory.CreateImportClient();
@@ -976,7 +973,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                      if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getArbitrageClients(tnAngleSelection, tdCloseoutdate, tcFohavingfilter, tcExchangecode, tcBooktypecode, tnSettlement);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                      else
                      {
                            _ImportClient = ServiceFactory.CreateImportClient();
@@ -1013,7 +1010,7 @@ namespace FenraTo.ImportProxy
                     ImportService _ImportClient;
 
                      if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getClearingMembers(tnSimplymergefile, tdCloseoutdate, tcExchangecode, tcBooktypecode, tnSettlement, tcPs03file, tcPs04file);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                      else
                      {
                              _ImportClient = ServiceFactory.CreateImportClient();
@@ -1050,7 +1047,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                       if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).getFOBanScripExport(tcMarketfile, tcBannedfile, tcOperation, tdTransactiondate, ref vFileDetail);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                       else
                       {
                               _ImportClient = ServiceFactory.CreateImportClient();
@@ -1089,7 +1086,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                      if (TwoTier)
-                        mResult = new BLL.bllImportHairCut(CurrentUserObj).Omnenowderivativesbanned(tcMarketfile, tcBannedfile, tcOperation, ref tcBannedscrips, tdTransactiondate, ref tcUnbannedscrips, tlOmnesysfile, tcExchangecode, ref vFileDetail);
+                        { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                     else
                     {
                           _ImportClient = ServiceFactory.CreateImportClient();
@@ -1126,7 +1123,7 @@ namespace FenraTo.ImportProxy
                      ImportService _ImportClient;
 
                      if (TwoTier)
-                         mResult = new BLL.bllImportHairCut(CurrentUserObj).getImportEKYC(vgetEKYCImport, tcModified, tcCalledFrom);
+                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                      else
                      {
                         _ImportClient = ServiceFactory.CreateImportClient();
@@ -1161,7 +1158,7 @@ namespace FenraTo.ImportProxy
                     ImportService _ImportClient;
 
                      if (TwoTier)
-                         mResult= new BLL.bllLDClassLibrary(CurrentUserObj).GetRolesDetails(AddRole, EditRole, DeleteRole);
+                         { throw new System.NotSupportedException("Two-tier mode calls the server business layer in-process; that layer is not part of the source."); }
                      else
                      {
                              _ImportClient = ServiceFactory.CreateImportClient();

@@ -130,439 +130,74 @@ namespace FenraTo.ReportDataProxy {
         /// Completion event for the collateral register print call, backed by adpo. The lowercase
         /// name is the public event name, so subscribers must use that exact spelling.
         /// </summary>
-        public event System.EventHandler<getCollateralRegisterPrintCompletedEventArgs> getCollateralRegisterPrintCompleted {
-            add {
-                var eventHandler = adpo;
-                var updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpo, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpo;
-                    updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpo;
-                var updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpo, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpo;
-                    updatedEventHandler = (System.EventHandler<getCollateralRegisterPrintCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getCollateralRegisterPrintCompletedEventArgs> getCollateralRegisterPrintCompleted;
         
         /// <summary>
         /// Completion event for the opening balance master call, backed by adpp.
         /// </summary>
-        public event System.EventHandler<GetDosOpbalMasterCompletedEventArgs> GetDosOpbalMasterCompleted {
-            add {
-                var eventHandler = adpp;
-                var updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpp, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpp;
-                    updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpp;
-                var updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpp, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpp;
-                    updatedEventHandler = (System.EventHandler<GetDosOpbalMasterCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<GetDosOpbalMasterCompletedEventArgs> GetDosOpbalMasterCompleted;
         
         /// <summary>
         /// Completion event for the cash and bank details call, backed by adpq.
         /// </summary>
-        public event System.EventHandler<getcashbankdetailsCompletedEventArgs> getcashbankdetailsCompleted {
-            add {
-                var eventHandler = adpq;
-                var updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpq, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpq;
-                    updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpq;
-                var updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpq, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpq;
-                    updatedEventHandler = (System.EventHandler<getcashbankdetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getcashbankdetailsCompletedEventArgs> getcashbankdetailsCompleted;
         
         /// <summary>
         /// Completion event for the narration master call, backed by adpr.
         /// </summary>
-        public event System.EventHandler<getDosNarrMastCompletedEventArgs> getDosNarrMastCompleted {
-            add {
-                var eventHandler = adpr;
-                var updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpr, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpr;
-                    updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpr;
-                var updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpr, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpr;
-                    updatedEventHandler = (System.EventHandler<getDosNarrMastCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getDosNarrMastCompletedEventArgs> getDosNarrMastCompleted;
         
         /// <summary>
         /// Completion event for the brokerage call, backed by adps.
         /// </summary>
-        public event System.EventHandler<getBrokerageCompletedEventArgs> getBrokerageCompleted {
-            add {
-                var eventHandler = adps;
-                var updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adps, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adps;
-                    updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adps;
-                var updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adps, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adps;
-                    updatedEventHandler = (System.EventHandler<getBrokerageCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getBrokerageCompletedEventArgs> getBrokerageCompleted;
         
         /// <summary>
         /// Completion event for the exposure figures call, backed by adpt.
         /// </summary>
-        public event System.EventHandler<getNbfcExpoCompletedEventArgs> getNbfcExpoCompleted {
-            add {
-                var eventHandler = adpt;
-                var updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpt, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpt;
-                    updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpt;
-                var updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpt, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpt;
-                    updatedEventHandler = (System.EventHandler<getNbfcExpoCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getNbfcExpoCompletedEventArgs> getNbfcExpoCompleted;
         
         /// <summary>
         /// Completion event for the cash-segment report, backed by adpu. It is separate from the
         /// cash-segment details event below, so a handler on one never fires for the other.
         /// </summary>
-        public event System.EventHandler<GetCashSegmentReportCompletedEventArgs> GetCashSegmentReportCompleted {
-            add {
-                var eventHandler = adpu;
-                var updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpu, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpu;
-                    updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpu;
-                var updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpu, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpu;
-                    updatedEventHandler = (System.EventHandler<GetCashSegmentReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<GetCashSegmentReportCompletedEventArgs> GetCashSegmentReportCompleted;
         
         /// <summary>
         /// Completion event for the cash-segment details call, backed by adpv.
         /// </summary>
-        public event System.EventHandler<getCashSegmentDetailsCompletedEventArgs> getCashSegmentDetailsCompleted {
-            add {
-                var eventHandler = adpv;
-                var updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpv, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpv;
-                    updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpv;
-                var updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpv, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpv;
-                    updatedEventHandler = (System.EventHandler<getCashSegmentDetailsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getCashSegmentDetailsCompletedEventArgs> getCashSegmentDetailsCompleted;
         
         /// <summary>
         /// Completion event for the net position export, backed by adpw.
         /// </summary>
-        public event System.EventHandler<ExportNetPositionRptCompletedEventArgs> ExportNetPositionRptCompleted {
-            add {
-                var eventHandler = adpw;
-                var updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpw, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpw;
-                    updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpw;
-                var updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpw, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpw;
-                    updatedEventHandler = (System.EventHandler<ExportNetPositionRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<ExportNetPositionRptCompletedEventArgs> ExportNetPositionRptCompleted;
         
         /// <summary>
         /// Completion event for the cost-base PDF call, backed by adpx.
         /// </summary>
-        public event System.EventHandler<CostBaseEtrPdfCompletedEventArgs> CostBaseEtrPdfCompleted {
-            add {
-                var eventHandler = adpx;
-                var updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpx, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpx;
-                    updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpx;
-                var updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpx, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpx;
-                    updatedEventHandler = (System.EventHandler<CostBaseEtrPdfCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<CostBaseEtrPdfCompletedEventArgs> CostBaseEtrPdfCompleted;
         
         /// <summary>
         /// Completion event for the cash-segment cost-basis report, backed by adpy.
         /// </summary>
-        public event System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs> getCashSegmentCostBasisRptCompleted {
-            add {
-                var eventHandler = adpy;
-                var updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpy, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpy;
-                    updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpy;
-                var updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpy, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpy;
-                    updatedEventHandler = (System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getCashSegmentCostBasisRptCompletedEventArgs> getCashSegmentCostBasisRptCompleted;
         
         /// <summary>
         /// Completion event for the client bill report, backed by adpz. The client bill events that
         /// follow each have their own field, so a screen has to subscribe to each call it starts.
         /// </summary>
-        public event System.EventHandler<getClientBillRptCompletedEventArgs> getClientBillRptCompleted {
-            add {
-                var eventHandler = adpz;
-                var updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpz, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpz;
-                    updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpz;
-                var updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpz, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpz;
-                    updatedEventHandler = (System.EventHandler<getClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for the client bill export, backed by adqa. The field names go on from
-        /// adpz to adqa, so they must not be renamed out of order with their events.
-        /// </summary>
-        public event System.EventHandler<ExportClientBillRptCompletedEventArgs> ExportClientBillRptCompleted {
-            add {
-                var eventHandler = adqa;
-                var updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqa, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqa;
-                    updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adqa;
-                var updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqa, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqa;
-                    updatedEventHandler = (System.EventHandler<ExportClientBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for listing client bill data files, backed by adqb.
-        /// </summary>
-        public event System.EventHandler<GetClientBillDatFilesCompletedEventArgs> GetClientBillDatFilesCompleted {
-            add {
-                var eventHandler = adqb;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqb, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqb;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adqb;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqb, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqb;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDatFilesCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for downloading a client bill data file, backed by adqc.
-        /// </summary>
-        public event System.EventHandler<GetClientBillDatDownloadCompletedEventArgs> GetClientBillDatDownloadCompleted {
-            add {
-                var eventHandler = adqc;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqc, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqc;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adqc;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqc, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqc;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDatDownloadCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for the client bill export list, backed by adqd.
-        /// </summary>
-        public event System.EventHandler<getClientBillExportListCompletedEventArgs> getClientBillExportListCompleted {
-            add {
-                var eventHandler = adqd;
-                var updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqd, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqd;
-                    updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adqd;
-                var updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqd, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqd;
-                    updatedEventHandler = (System.EventHandler<getClientBillExportListCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for the entire-bill client report, backed by adqe.
-        /// </summary>
-        public event System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs> GetClientBillEntireBillRptCompleted {
-            add {
-                var eventHandler = adqe;
-                var updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqe, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqe;
-                    updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adqe;
-                var updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqe, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqe;
-                    updatedEventHandler = (System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
-        
-        /// <summary>
-        /// Completion event for the client bill text-mode report, backed by adqf. It is the last
-        /// event in this part of the class and follows the same add and remove loop.
-        /// </summary>
-        public event System.EventHandler<GetClientBillDosReportCompletedEventArgs> GetClientBillDosReportCompleted {
-            add {
-                var eventHandler = adqf;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqf, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqf;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            // As with the others, a handler left subscribed keeps its subscriber reachable for as
-            // long as this client lives, so screens should unsubscribe here when they close.
-            remove {
-                var eventHandler = adqf;
-                var updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adqf, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adqf;
-                    updatedEventHandler = (System.EventHandler<GetClientBillDosReportCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<getClientBillRptCompletedEventArgs> getClientBillRptCompleted;
+        public event System.EventHandler<ExportClientBillRptCompletedEventArgs> ExportClientBillRptCompleted;
+
+        public event System.EventHandler<GetClientBillDatFilesCompletedEventArgs> GetClientBillDatFilesCompleted;
+
+        public event System.EventHandler<GetClientBillDatDownloadCompletedEventArgs> GetClientBillDatDownloadCompleted;
+
+        public event System.EventHandler<getClientBillExportListCompletedEventArgs> getClientBillExportListCompleted;
+
+        public event System.EventHandler<GetClientBillEntireBillRptCompletedEventArgs> GetClientBillEntireBillRptCompleted;
+
+        public event System.EventHandler<GetClientBillDosReportCompletedEventArgs> GetClientBillDosReportCompleted;
     }
 }
