@@ -25,6 +25,7 @@ using FenraTo.UtilityServiceProxy;
 using FenraTo.ReportProgressDuplexProxy;
 using FenraTo.DuplexProxy;
 using FenraTo.iTradeProxy;
+using Model;
 
 namespace FenraTo
 {
