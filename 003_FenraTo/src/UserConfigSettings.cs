@@ -30,15 +30,15 @@ namespace FenraTo
                 if (mWallpapertype == "None")
                     ApplicationSettings.Current.WallPaperType = WallPaperType.None;
                 else
-                    ApplicationSettings.Current.WallPaperType = mWallpapertype.ConvertToEnum<WallPaperType>();
+                    ApplicationSettings.Current.WallPaperType = MyMethods.ConvertToEnum<WallPaperType>(mWallpapertype);
             }
             else
                 ApplicationSettings.Current.WallPaperType = WallPaperType.None;
             ApplicationSettings.Current.CurrentTheme = GetConfig(modUserConfig.Theme);
             ApplicationSettings.Current.FontFamily = GetConfig(modUserConfig.Font);
             // The container type is always DocumentPanel, whatever was saved.
-            ApplicationSettings.Current.ContainerType = "DocumentPanel".ConvertToEnum<ContainerType>();
-            ApplicationSettings.Current.ScrollBarType = GetConfig(modUserConfig.ScrollBarType).ConvertToEnum<ScrollBarType>();
+            ApplicationSettings.Current.ContainerType = MyMethods.ConvertToEnum<ContainerType>("DocumentPanel");
+            ApplicationSettings.Current.ScrollBarType = MyMethods.ConvertToEnum<ScrollBarType>(GetConfig(modUserConfig.ScrollBarType));
 
             //if appsettings is static memory leak will happen,so we need to remove event if its  already registered 
 

@@ -216,7 +216,7 @@ namespace AppControls
     /// <summary>
     ///   Enumeration for Calling Form->Container Type  type of form container
     /// </summary>
-    public enum ContainerType { DocumentPanel };
+    public enum ContainerType { DocumentPanel, DockingPanel };
 
     /// <summary>
     ///   Enumeration for Calling Export States exported file type
