@@ -147,6 +147,9 @@ namespace AppControls
         
         public static ControlTemplate ScrollControlTemplate;
 
+        public static bool ShowPrintBtn = true;
+        public static bool ShowExcelBtn = true;
+
         public static Action<ExcelSettingArgs> InitializeExcelSettings;
         public static Action<object> ExportFunction;
 
