@@ -70,46 +70,46 @@ namespace Model
             set { SetValue(ref m_NDEPOSITEFUND, value, "NDEPOSITEFUND"); }
         }
 
-        private string m_NBENVALUE;
+        private double m_NBENVALUE;
 
         [DataMember]
-        public string NBENVALUE
+        public double NBENVALUE
         {
             get { return m_NBENVALUE; }
             set { SetValue(ref m_NBENVALUE, value, "NBENVALUE"); }
         }
 
-        private string m_NCLRCLIENTBANKBAL;
+        private double m_NCLRCLIENTBANKBAL;
 
         [DataMember]
-        public string NCLRCLIENTBANKBAL
+        public double NCLRCLIENTBANKBAL
         {
             get { return m_NCLRCLIENTBANKBAL; }
             set { SetValue(ref m_NCLRCLIENTBANKBAL, value, "NCLRCLIENTBANKBAL"); }
         }
 
-        private int m_NTOTAL2;
+        private double m_NTOTAL2;
 
         [DataMember]
-        public int NTOTAL2
+        public double NTOTAL2
         {
             get { return m_NTOTAL2; }
             set { SetValue(ref m_NTOTAL2, value, "NTOTAL2"); }
         }
 
-        private string m_NTOTALCREDITOR;
+        private double m_NTOTALCREDITOR;
 
         [DataMember]
-        public string NTOTALCREDITOR
+        public double NTOTALCREDITOR
         {
             get { return m_NTOTALCREDITOR; }
             set { SetValue(ref m_NTOTALCREDITOR, value, "NTOTALCREDITOR"); }
         }
 
-        private string m_NCLRSETTLEBANKBAL;
+        private double m_NCLRSETTLEBANKBAL;
 
         [DataMember]
-        public string NCLRSETTLEBANKBAL
+        public double NCLRSETTLEBANKBAL
         {
             get { return m_NCLRSETTLEBANKBAL; }
             set { SetValue(ref m_NCLRSETTLEBANKBAL, value, "NCLRSETTLEBANKBAL"); }

@@ -14,9 +14,9 @@ namespace Model
         public string Header2 { get; set; }
 
         [DataMember]
-        public string Header2Value { get; set; }
+        public double? Header2Value { get; set; }
 
         [DataMember]
-        public string Healder1Value { get; set; }
+        public double? Healder1Value { get; set; }
     }
 }

@@ -38,7 +38,7 @@ namespace Model
         public int NNETQTY { get; set; }
 
         [DataMember]
-        public string QUANTITY { get; set; }
+        public double QUANTITY { get; set; }
 
         [DataMember]
         public string BRCODE { get; set; }
@@ -65,7 +65,7 @@ namespace Model
         public int NSETTLEMENT { get; set; }
 
         [DataMember]
-        public string NSTOCKHELD { get; set; }
+        public double NSTOCKHELD { get; set; }
 
         [DataMember]
         public string NTOKENNUMBER { get; set; }

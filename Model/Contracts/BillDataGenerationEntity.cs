@@ -23,7 +23,7 @@ namespace Model
         public string BookType { get; set; }
 
         [DataMember]
-        public double Settlement { get; set; }
+        public int Settlement { get; set; }
 
         [DataMember]
         public string GroupCode { get; set; }
@@ -182,10 +182,10 @@ namespace Model
         public string nRowHandle { get; set; }
 
         [DataMember]
-        public string BillCrPostingDate { get; set; }
+        public DateTime BillCrPostingDate { get; set; }
 
         [DataMember]
-        public string BillDrPostingDate { get; set; }
+        public DateTime BillDrPostingDate { get; set; }
 
         [DataMember]
         public string ChargeMinProsFees { get; set; }

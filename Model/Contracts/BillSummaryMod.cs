@@ -32,7 +32,7 @@ namespace Model
         public string CSMSMESSAGE { get; set; }
 
         [DataMember]
-        public double NSETTLEMENT { get; set; }
+        public int NSETTLEMENT { get; set; }
 
         [DataMember]
         public DateTime BILLDATE { get; set; }

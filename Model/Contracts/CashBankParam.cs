@@ -23,7 +23,7 @@ namespace Model
         public string icuseraction { get; set; }
 
         [DataMember]
-        public string icAutoVoucher { get; set; }
+        public bool icAutoVoucher { get; set; }
 
         [DataMember]
         public string iccashbankdetail { get; set; }

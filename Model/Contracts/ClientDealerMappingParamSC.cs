@@ -125,7 +125,7 @@ namespace Model
         public string tcExportcriteria { get; set; }
 
         [DataMember]
-        public string tdPoadate { get; set; }
+        public DateTime tdPoadate { get; set; }
 
         [DataMember]
         public double tnAboveage { get; set; }

@@ -17,7 +17,7 @@ namespace Model
         public string dMarginFund { get; set; }
 
         [DataMember]
-        public string dTotFund { get; set; }
+        public double dTotFund { get; set; }
 
         [DataMember]
         public string dTranDate { get; set; }

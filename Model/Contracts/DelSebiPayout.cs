@@ -23,6 +23,6 @@ namespace Model
         public DateTime icvoucherdate { get; set; }
 
         [DataMember]
-        public string insettlement { get; set; }
+        public int insettlement { get; set; }
     }
 }

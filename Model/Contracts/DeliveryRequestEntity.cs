@@ -52,10 +52,10 @@ namespace Model
             set { SetValue(ref m_TotalRequestAmount, value, "TotalRequestAmount"); }
         }
 
-        private int m_NewMarketValue;
+        private double m_NewMarketValue;
 
         [DataMember]
-        public int NewMarketValue
+        public double NewMarketValue
         {
             get { return m_NewMarketValue; }
             set { SetValue(ref m_NewMarketValue, value, "NewMarketValue"); }

@@ -8,12 +8,21 @@ namespace Model
     public class ExchMargPledg
     {
         [DataMember]
-        public int NENTEREDQTY { get; set; }
+        public double NENTEREDQTY { get; set; }
 
         [DataMember]
         public int Indexvalue { get; set; }
 
         [DataMember]
-        public int NENTEREDVALUE { get; set; }
+        public double NENTEREDVALUE { get; set; }
+
+        [DataMember]
+        public double MARKET { get; set; }
+
+        [DataMember]
+        public double NPLEDGEBLEQTY { get; set; }
+
+        [DataMember]
+        public double NVALFACTOR { get; set; }
     }
 }

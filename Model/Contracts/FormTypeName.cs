@@ -194,6 +194,10 @@ namespace Model
         [EnumMember]
         VarMarginExport,
         [EnumMember]
-        ZoomClientWise
+        ZoomClientWise,
+        [EnumMember]
+        NSTMPFILE,
+        [EnumMember]
+        SPICEIMPSSPMFILE
     }
 }

@@ -29,7 +29,7 @@ namespace Model
         public string CBENACCNO { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string CDEPOSITORY { get; set; }

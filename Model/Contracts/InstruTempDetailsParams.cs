@@ -8,7 +8,7 @@ namespace Model
     public class InstruTempDetailsParams
     {
         [DataMember]
-        public string dblVal { get; set; }
+        public double dblVal { get; set; }
 
         [DataMember]
         public string strVal { get; set; }

@@ -20,7 +20,7 @@ namespace Model
         public string LCDefault { get; set; }
 
         [DataMember]
-        public string LayoutStream { get; set; }
+        public byte[] LayoutStream { get; set; }
 
         [DataMember]
         public string Status { get; set; }

@@ -26,7 +26,7 @@ namespace Model
         public string tcReportingexchangecode { get; set; }
 
         [DataMember]
-        public string tdMarketdate { get; set; }
+        public DateTime tdMarketdate { get; set; }
 
         [DataMember]
         public int tnIncludebenmarginaccount { get; set; }
@@ -47,7 +47,7 @@ namespace Model
         public string tcTurnovercode { get; set; }
 
         [DataMember]
-        public string tdBentopoolenddate { get; set; }
+        public DateTime tdBentopoolenddate { get; set; }
 
         [DataMember]
         public string tdFinancialupto { get; set; }
@@ -104,22 +104,22 @@ namespace Model
         public string tcTypeofinstrument { get; set; }
 
         [DataMember]
-        public string tdBentopoolstartdate { get; set; }
+        public DateTime tdBentopoolstartdate { get; set; }
 
         [DataMember]
-        public string tdEPIDate { get; set; }
+        public DateTime tdEPIDate { get; set; }
 
         [DataMember]
-        public string tdEndDate { get; set; }
+        public DateTime tdEndDate { get; set; }
 
         [DataMember]
-        public string tdEpndate { get; set; }
+        public DateTime tdEpndate { get; set; }
 
         [DataMember]
-        public string tdExpirydate { get; set; }
+        public DateTime tdExpirydate { get; set; }
 
         [DataMember]
-        public string tdIssuedate { get; set; }
+        public DateTime tdIssuedate { get; set; }
 
         [DataMember]
         public double tnAdditionalpercentage { get; set; }

@@ -20,10 +20,10 @@ namespace Model
         public int tnAutoAllocateqty { get; set; }
 
         [DataMember]
-        public string tdDoExecutiondt { get; set; }
+        public DateTime tdDoExecutiondt { get; set; }
 
         [DataMember]
-        public string tdPayoutdate { get; set; }
+        public DateTime tdPayoutdate { get; set; }
 
         [DataMember]
         public int tnAngleselection { get; set; }
@@ -35,10 +35,10 @@ namespace Model
         public string tcAction { get; set; }
 
         [DataMember]
-        public string tdTransactiondate { get; set; }
+        public DateTime tdTransactiondate { get; set; }
 
         [DataMember]
-        public string tdTrnasferdate { get; set; }
+        public DateTime tdTrnasferdate { get; set; }
 
         [DataMember]
         public int tnCDSLgrosspayin { get; set; }

@@ -11,16 +11,16 @@ namespace Model
         public string tcFileName { get; set; }
 
         [DataMember]
-        public string tdFinancedate { get; set; }
+        public DateTime tdFinancedate { get; set; }
 
         [DataMember]
-        public string tdMarketdate { get; set; }
+        public DateTime tdMarketdate { get; set; }
 
         [DataMember]
-        public string tdTodaydate { get; set; }
+        public DateTime tdTodaydate { get; set; }
 
         [DataMember]
-        public string tdVardate { get; set; }
+        public DateTime tdVardate { get; set; }
 
         [DataMember]
         public double tnAdditionalpercentage { get; set; }
@@ -71,7 +71,7 @@ namespace Model
         public double tnRiskpercentage { get; set; }
 
         [DataMember]
-        public string tnSebimtfProductcode { get; set; }
+        public int tnSebimtfProductcode { get; set; }
 
         [DataMember]
         public int tnTransfermodeclearance { get; set; }

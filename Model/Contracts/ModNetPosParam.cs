@@ -8,7 +8,7 @@ namespace Model
     public class ModNetPosParam
     {
         [DataMember]
-        public string dtTrans { get; set; }
+        public DateTime dtTrans { get; set; }
 
         [DataMember]
         public string tcCashhavingfilter { get; set; }

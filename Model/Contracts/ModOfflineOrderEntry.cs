@@ -23,7 +23,7 @@ namespace Model
         public DateTime FinancialDate { get; set; }
 
         [DataMember]
-        public string Settlement { get; set; }
+        public int Settlement { get; set; }
 
         [DataMember]
         public int BatchNumber { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public string CCHEQUENO { get; set; }
 
         [DataMember]
-        public string NAMOUNTREQUESTED { get; set; }
+        public double NAMOUNTREQUESTED { get; set; }
 
         [DataMember]
         public string REEMARK1 { get; set; }

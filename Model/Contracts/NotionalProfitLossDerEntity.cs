@@ -62,7 +62,7 @@ namespace Model
         public string SendSMS { get; set; }
 
         [DataMember]
-        public string StockExchangeCode { get; set; }
+        public int StockExchangeCode { get; set; }
 
         [DataMember]
         public DateTime? TransactionDate { get; set; }

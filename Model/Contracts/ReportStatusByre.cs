@@ -8,6 +8,6 @@ namespace Model
     public class ReportStatusByre
     {
         [DataMember]
-        public string ClientDetails { get; set; }
+        public byte[] ClientDetails { get; set; }
     }
 }

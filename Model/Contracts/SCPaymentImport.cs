@@ -26,10 +26,10 @@ namespace Model
         public int inSelected { get; set; }
 
         [DataMember]
-        public decimal inamount { get; set; }
+        public double inamount { get; set; }
 
         [DataMember]
-        public decimal infundamount { get; set; }
+        public double infundamount { get; set; }
 
         [DataMember]
         public string iccFiller4 { get; set; }
@@ -59,10 +59,10 @@ namespace Model
         public bool SourceUpdated { get; set; }
 
         [DataMember]
-        public string icbankreco { get; set; }
+        public int icbankreco { get; set; }
 
         [DataMember]
-        public string icbounce { get; set; }
+        public int icbounce { get; set; }
 
         [DataMember]
         public string icbranchcode { get; set; }
@@ -83,22 +83,22 @@ namespace Model
         public string icdrcrindicator { get; set; }
 
         [DataMember]
-        public string icentryindicator { get; set; }
+        public int icentryindicator { get; set; }
 
         [DataMember]
         public string icexchange { get; set; }
 
         [DataMember]
-        public string icproductindicator { get; set; }
+        public int icproductindicator { get; set; }
 
         [DataMember]
         public string icstatus { get; set; }
 
         [DataMember]
-        public string idvoucherdate { get; set; }
+        public DateTime idvoucherdate { get; set; }
 
         [DataMember]
-        public string incFiller5 { get; set; }
+        public int incFiller5 { get; set; }
 
         [DataMember]
         public string incFiller6 { get; set; }
@@ -107,10 +107,10 @@ namespace Model
         public int Charges { get; set; }
 
         [DataMember]
-        public string isError { get; set; }
+        public bool isError { get; set; }
 
         [DataMember]
-        public string nPurposecode { get; set; }
+        public int nPurposecode { get; set; }
 
         [DataMember]
         public string BankAcNo { get; set; }
@@ -125,6 +125,6 @@ namespace Model
         public string TokenNo { get; set; }
 
         [DataMember]
-        public string lnSubProductcode { get; set; }
+        public int lnSubProductcode { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class SauRegParam
     {
         [DataMember]
-        public string dSqOffDate { get; set; }
+        public DateTime dSqOffDate { get; set; }
 
         [DataMember]
         public string tcExchcode { get; set; }
@@ -38,6 +38,6 @@ namespace Model
         public int tnIgnoreOpening { get; set; }
 
         [DataMember]
-        public string tnProductcode { get; set; }
+        public int tnProductcode { get; set; }
     }
 }

@@ -14,7 +14,7 @@ namespace Model
         public int inSelected { get; set; }
 
         [DataMember]
-        public string inamount { get; set; }
+        public double inamount { get; set; }
 
         [DataMember]
         public string icvoucherno { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string icstatus { get; set; }
 
         [DataMember]
-        public string isError { get; set; }
+        public bool isError { get; set; }
 
         [DataMember]
         public string icBookTypecode { get; set; }
@@ -56,28 +56,28 @@ namespace Model
         public string icspecialjv { get; set; }
 
         [DataMember]
-        public string idvoucherdate { get; set; }
+        public DateTime idvoucherdate { get; set; }
 
         [DataMember]
-        public string inPrintChrg1 { get; set; }
+        public int inPrintChrg1 { get; set; }
 
         [DataMember]
-        public string inPrintChrg2 { get; set; }
+        public int inPrintChrg2 { get; set; }
 
         [DataMember]
-        public string inPrintChrg3 { get; set; }
+        public int inPrintChrg3 { get; set; }
 
         [DataMember]
-        public string inentryindicator { get; set; }
+        public int inentryindicator { get; set; }
 
         [DataMember]
-        public string inproductcode { get; set; }
+        public int inproductcode { get; set; }
 
         [DataMember]
-        public string insettlement { get; set; }
+        public int insettlement { get; set; }
 
         [DataMember]
-        public string insubproductcode { get; set; }
+        public int insubproductcode { get; set; }
 
         [DataMember]
         public string CDESCRIPTION { get; set; }

@@ -11,13 +11,13 @@ namespace Model
         public int inSelected { get; set; }
 
         [DataMember]
-        public decimal inAmount { get; set; }
+        public double inAmount { get; set; }
 
         [DataMember]
         public string icVoucherNo { get; set; }
 
         [DataMember]
-        public decimal inDepositamount { get; set; }
+        public double inDepositamount { get; set; }
 
         [DataMember]
         public bool SourceUpdated { get; set; }
@@ -89,30 +89,30 @@ namespace Model
         public string icnarration4 { get; set; }
 
         [DataMember]
-        public string idVoucherDate { get; set; }
+        public DateTime idVoucherDate { get; set; }
 
         [DataMember]
-        public string inBankReco { get; set; }
+        public int inBankReco { get; set; }
 
         [DataMember]
-        public string inChqBounStatus { get; set; }
+        public int inChqBounStatus { get; set; }
 
         [DataMember]
-        public string inEntryIndicator { get; set; }
+        public int inEntryIndicator { get; set; }
 
         [DataMember]
-        public string inEntryUID { get; set; }
+        public long inEntryUID { get; set; }
 
         [DataMember]
-        public string inFiller4 { get; set; }
+        public int inFiller4 { get; set; }
 
         [DataMember]
-        public string inProdCode { get; set; }
+        public int inProdCode { get; set; }
 
         [DataMember]
         public string lcAcBkCode { get; set; }
 
         [DataMember]
-        public string nPurposecode { get; set; }
+        public int nPurposecode { get; set; }
     }
 }

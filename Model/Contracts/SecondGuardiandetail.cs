@@ -44,7 +44,7 @@ namespace Model
         public string c2ndgudiantel3 { get; set; }
 
         [DataMember]
-        public string C2ndguardianpincode { get; set; }
+        public int C2ndguardianpincode { get; set; }
 
         [DataMember]
         public string C2ndguardianprefix { get; set; }

@@ -42,5 +42,17 @@ namespace Model
 
         [DataMember]
         public string cStatus { get; set; }
+
+        [DataMember]
+        public string ReportId { get; set; }
+
+        [DataMember]
+        public string ClientCode { get; set; }
+
+        [DataMember]
+        public string EmailStatus { get; set; }
+
+        [DataMember]
+        public string MailStatus { get; set; }
     }
 }

@@ -88,10 +88,10 @@ namespace Model
             set { SetValue(ref m_PhysicalFilter, value, "PhysicalFilter"); }
         }
 
-        private string m_Settlement;
+        private int m_Settlement;
 
         [DataMember]
-        public string Settlement
+        public int Settlement
         {
             get { return m_Settlement; }
             set { SetValue(ref m_Settlement, value, "Settlement"); }

@@ -29,6 +29,6 @@ namespace Model
         public string OPERATION { get; set; }
 
         [DataMember]
-        public double VALLAN { get; set; }
+        public int VALLAN { get; set; }
     }
 }

@@ -88,10 +88,10 @@ namespace Model
             set { SetValue(ref m_COCCUPATIONCODE, value, "COCCUPATIONCODE"); }
         }
 
-        private string m_NROWNUMBER;
+        private int m_NROWNUMBER;
 
         [DataMember]
-        public string NROWNUMBER
+        public int NROWNUMBER
         {
             get { return m_NROWNUMBER; }
             set { SetValue(ref m_NROWNUMBER, value, "NROWNUMBER"); }

@@ -53,7 +53,7 @@ namespace Model
         public string UserCode { get; set; }
 
         [DataMember]
-        public string Commodity { get; set; }
+        public int Commodity { get; set; }
 
         [DataMember]
         public bool IgnoreDecimal { get; set; }
@@ -107,7 +107,7 @@ namespace Model
         public string dLicencedt { get; set; }
 
         [DataMember]
-        public string gRptSetting { get; set; }
+        public Login.ReportSetting gRptSetting { get; set; }
 
         [DataMember]
         public string lcLicVal { get; set; }
