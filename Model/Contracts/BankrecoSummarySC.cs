@@ -26,6 +26,6 @@ namespace Model
         public decimal NFUNDTOWITHDRAW { get; set; }
 
         [DataMember]
-        public string dTranDate { get; set; }
+        public DateTime dTranDate { get; set; }
     }
 }

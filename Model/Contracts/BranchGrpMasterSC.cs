@@ -11,7 +11,7 @@ namespace Model
         public string CtclBrCode { get; set; }
 
         [DataMember]
-        public int? NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string cCtclIpAddress { get; set; }

@@ -377,7 +377,7 @@ namespace Model
         public DateTime idNomineeDateofBirth { get; set; }
 
         [DataMember]
-        public string in2ndGuardPincode { get; set; }
+        public int in2ndGuardPincode { get; set; }
 
         [DataMember]
         public int in2ndNomineeMinorFlag { get; set; }

@@ -179,7 +179,7 @@ namespace Model
         public bool Cwarehousingclient { get; set; }
 
         [DataMember]
-        public string Nstorenetratein4Digit { get; set; }
+        public bool Nstorenetratein4Digit { get; set; }
 
         [DataMember]
         public bool CMarginclient { get; set; }
@@ -236,7 +236,7 @@ namespace Model
         public string Caddressproofdescper { get; set; }
 
         [DataMember]
-        public string Cfobrokerage { get; set; }
+        public bool Cfobrokerage { get; set; }
 
         [DataMember]
         public DateTime Dateofbirth { get; set; }

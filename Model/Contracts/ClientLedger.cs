@@ -26,19 +26,19 @@ namespace Model
         public string NCOLLATERAL { get; set; }
 
         [DataMember]
-        public string NCREDITMARGIN { get; set; }
+        public double NCREDITMARGIN { get; set; }
 
         [DataMember]
-        public string NCURBALANCE { get; set; }
+        public double NCURBALANCE { get; set; }
 
         [DataMember]
         public string NPLEDGEVALUE { get; set; }
 
         [DataMember]
-        public string NSECURITYVALUE { get; set; }
+        public double NSECURITYVALUE { get; set; }
 
         [DataMember]
-        public string NSTOCKPAYIN { get; set; }
+        public double NSTOCKPAYIN { get; set; }
 
         [DataMember]
         public string CBRANCHCODE { get; set; }

@@ -223,10 +223,10 @@ namespace Model
             set { SetValue(ref m_NRECQTY, value, "NRECQTY"); }
         }
 
-        private string m_NSETTLEMENT;
+        private int m_NSETTLEMENT;
 
         [DataMember]
-        public string NSETTLEMENT
+        public int NSETTLEMENT
         {
             get { return m_NSETTLEMENT; }
             set { SetValue(ref m_NSETTLEMENT, value, "NSETTLEMENT"); }

@@ -14,7 +14,7 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string ClientDetails { get; set; }
+        public byte[] ClientDetails { get; set; }
 
         [DataMember]
         public string ErrorDescription { get; set; }

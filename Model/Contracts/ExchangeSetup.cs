@@ -14,6 +14,6 @@ namespace Model
         public string CSEBIREGISTRATIONNUMBER { get; set; }
 
         [DataMember]
-        public string nBatchNumber { get; set; }
+        public int nBatchNumber { get; set; }
     }
 }

@@ -17,7 +17,7 @@ namespace Model
         public string Cdeliverybrok { get; set; }
 
         [DataMember]
-        public string Cfobrokerage { get; set; }
+        public bool Cfobrokerage { get; set; }
 
         [DataMember]
         public string Chargeservicetax { get; set; }

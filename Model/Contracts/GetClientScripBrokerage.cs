@@ -8,7 +8,7 @@ namespace Model
     public class GetClientScripBrokerage
     {
         [DataMember]
-        public int? NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string CLIENTCODE { get; set; }

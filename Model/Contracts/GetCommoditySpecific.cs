@@ -8,7 +8,7 @@ namespace Model
     public class GetCommoditySpecific
     {
         [DataMember]
-        public int? NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string CCOMPCODE { get; set; }

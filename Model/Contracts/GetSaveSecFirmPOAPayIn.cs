@@ -44,7 +44,7 @@ namespace Model
         public bool lchkIgNBFC { get; set; }
 
         [DataMember]
-        public string ncboTranto { get; set; }
+        public int ncboTranto { get; set; }
 
         [DataMember]
         public double nchkDedDay { get; set; }

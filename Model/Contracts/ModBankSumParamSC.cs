@@ -17,7 +17,7 @@ namespace Model
         public string tcOption { get; set; }
 
         [DataMember]
-        public string tdRecouptodate { get; set; }
+        public DateTime tdRecouptodate { get; set; }
 
         [DataMember]
         public string tcOperation { get; set; }

@@ -26,6 +26,6 @@ namespace Model
         public double TotalVoucherAmount { get; set; }
 
         [DataMember]
-        public decimal NVOUCHERAMT { get; set; }
+        public double NVOUCHERAMT { get; set; }
     }
 }

@@ -65,7 +65,7 @@ namespace Model
         public string Ninternettradingclient { get; set; }
 
         [DataMember]
-        public string Nstorenetratein4Digit { get; set; }
+        public bool Nstorenetratein4Digit { get; set; }
 
         [DataMember]
         public string cClientBSEexchangeactivate { get; set; }

@@ -34,13 +34,22 @@ namespace Model
             set { SetValue(ref m_RowState, value, "RowState"); }
         }
 
-        private string m_urowhandle;
+        private int m_urowhandle;
 
         [DataMember]
-        public string urowhandle
+        public int urowhandle
         {
             get { return m_urowhandle; }
             set { SetValue(ref m_urowhandle, value, "urowhandle"); }
+        }
+
+        private string m_cStatus;
+
+        [DataMember]
+        public string cStatus
+        {
+            get { return m_cStatus; }
+            set { SetValue(ref m_cStatus, value, "cStatus"); }
         }
     }
 }

@@ -43,10 +43,10 @@ namespace Model
             set { SetValue(ref m_BrCd, value, "BrCd"); }
         }
 
-        private string m_ProdCd;
+        private short? m_ProdCd;
 
         [DataMember]
-        public string ProdCd
+        public short? ProdCd
         {
             get { return m_ProdCd; }
             set { SetValue(ref m_ProdCd, value, "ProdCd"); }
@@ -61,10 +61,10 @@ namespace Model
             set { SetValue(ref m_CName2, value, "CName2"); }
         }
 
-        private string m_ChkDlvry;
+        private bool m_ChkDlvry;
 
         [DataMember]
-        public string ChkDlvry
+        public bool ChkDlvry
         {
             get { return m_ChkDlvry; }
             set { SetValue(ref m_ChkDlvry, value, "ChkDlvry"); }
@@ -88,10 +88,10 @@ namespace Model
             set { SetValue(ref m_CName, value, "CName"); }
         }
 
-        private string m_Sharedt;
+        private DateTime? m_Sharedt;
 
         [DataMember]
-        public string Sharedt
+        public DateTime? Sharedt
         {
             get { return m_Sharedt; }
             set { SetValue(ref m_Sharedt, value, "Sharedt"); }
@@ -115,19 +115,19 @@ namespace Model
             set { SetValue(ref m_ExchType, value, "ExchType"); }
         }
 
-        private string m_Qty;
+        private double? m_Qty;
 
         [DataMember]
-        public string Qty
+        public double? Qty
         {
             get { return m_Qty; }
             set { SetValue(ref m_Qty, value, "Qty"); }
         }
 
-        private string m_Trasdt;
+        private DateTime? m_Trasdt;
 
         [DataMember]
-        public string Trasdt
+        public DateTime? Trasdt
         {
             get { return m_Trasdt; }
             set { SetValue(ref m_Trasdt, value, "Trasdt"); }

@@ -8,16 +8,16 @@ namespace Model
     public class SebiAnnexure
     {
         [DataMember]
-        public string NCHARGEAMOUNT { get; set; }
+        public double NCHARGEAMOUNT { get; set; }
 
         [DataMember]
         public string NINTEREST { get; set; }
 
         [DataMember]
-        public string NCURBALANCECR { get; set; }
+        public double NCURBALANCECR { get; set; }
 
         [DataMember]
-        public string NCURBALANCE { get; set; }
+        public double NCURBALANCE { get; set; }
 
         [DataMember]
         public string NFUNDRETAIN { get; set; }
@@ -26,25 +26,25 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string NCOLATERALCR { get; set; }
+        public double NCOLATERALCR { get; set; }
 
         [DataMember]
-        public string NCOLATERALDR { get; set; }
+        public double NCOLATERALDR { get; set; }
 
         [DataMember]
         public string NFUNDRETAINCLIENT { get; set; }
 
         [DataMember]
-        public string NSECURITYVALUE { get; set; }
+        public double NSECURITYVALUE { get; set; }
 
         [DataMember]
-        public string NSECURITYVALUECR { get; set; }
+        public double NSECURITYVALUECR { get; set; }
 
         [DataMember]
-        public string UNENCUMBECR { get; set; }
+        public double UNENCUMBECR { get; set; }
 
         [DataMember]
-        public string UNENCUMBEDR { get; set; }
+        public double UNENCUMBEDR { get; set; }
 
         [DataMember]
         public string BranchCode { get; set; }
@@ -74,7 +74,7 @@ namespace Model
         public string NOTHEROSOBL { get; set; }
 
         [DataMember]
-        public string NOTHERT1BAL { get; set; }
+        public double NOTHERT1BAL { get; set; }
 
         [DataMember]
         public string NSTOCKPAYIN { get; set; }
@@ -89,10 +89,10 @@ namespace Model
         public string NFDRVALUE { get; set; }
 
         [DataMember]
-        public string NFUNDSETTLE { get; set; }
+        public double NFUNDSETTLE { get; set; }
 
         [DataMember]
-        public string NFUTURESETTLE { get; set; }
+        public double NFUTURESETTLE { get; set; }
 
         [DataMember]
         public string NMARGINAFTERPLEDGE { get; set; }
@@ -107,22 +107,22 @@ namespace Model
         public string NSECBEFORE { get; set; }
 
         [DataMember]
-        public string NSECSETTLE { get; set; }
+        public double NSECSETTLE { get; set; }
 
         [DataMember]
         public string NTOTALBALANCE { get; set; }
 
         [DataMember]
-        public string NTOTALCR { get; set; }
+        public double NTOTALCR { get; set; }
 
         [DataMember]
-        public string NTOTALDR { get; set; }
+        public double NTOTALDR { get; set; }
 
         [DataMember]
-        public string NTOTALSECCR { get; set; }
+        public double NTOTALSECCR { get; set; }
 
         [DataMember]
-        public string NTOTALSECDR { get; set; }
+        public double NTOTALSECDR { get; set; }
 
         [DataMember]
         public string NTOTRETENTION { get; set; }
@@ -134,28 +134,28 @@ namespace Model
         public string nBalancemargin { get; set; }
 
         [DataMember]
-        public string NNSECURSPAN { get; set; }
+        public double NNSECURSPAN { get; set; }
 
         [DataMember]
-        public string NNSEFSPAN { get; set; }
+        public double NNSEFSPAN { get; set; }
 
         [DataMember]
-        public string NNSEFTURN { get; set; }
+        public double NNSEFTURN { get; set; }
 
         [DataMember]
-        public string NNSESPAN { get; set; }
+        public double NNSESPAN { get; set; }
 
         [DataMember]
-        public string NNSETURN { get; set; }
+        public double NNSETURN { get; set; }
 
         [DataMember]
-        public string NOTHERSPAN { get; set; }
+        public double NOTHERSPAN { get; set; }
 
         [DataMember]
-        public string NOTHERTURN { get; set; }
+        public double NOTHERTURN { get; set; }
 
         [DataMember]
-        public string NSECURTURN { get; set; }
+        public double NSECURTURN { get; set; }
 
         [DataMember]
         public string transactionDate { get; set; }

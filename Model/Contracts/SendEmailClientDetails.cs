@@ -34,13 +34,58 @@ namespace Model
             set { SetValue(ref m_cStatus, value, "cStatus"); }
         }
 
-        private string m_urowhandle;
+        private int m_urowhandle;
 
         [DataMember]
-        public string urowhandle
+        public int urowhandle
         {
             get { return m_urowhandle; }
             set { SetValue(ref m_urowhandle, value, "urowhandle"); }
+        }
+
+        private string m_Email;
+
+        [DataMember]
+        public string Email
+        {
+            get { return m_Email; }
+            set { SetValue(ref m_Email, value, "Email"); }
+        }
+
+        private string m_EmailBCC;
+
+        [DataMember]
+        public string EmailBCC
+        {
+            get { return m_EmailBCC; }
+            set { SetValue(ref m_EmailBCC, value, "EmailBCC"); }
+        }
+
+        private string m_EmailCC;
+
+        [DataMember]
+        public string EmailCC
+        {
+            get { return m_EmailCC; }
+            set { SetValue(ref m_EmailCC, value, "EmailCC"); }
+        }
+
+        private string m_cBranchCode;
+
+        [DataMember]
+        public string cBranchCode
+        {
+            get { return m_cBranchCode; }
+            set { SetValue(ref m_cBranchCode, value, "cBranchCode"); }
+        }
+
+        private string m_cClientName;
+
+        [DataMember]
+        public string cClientName
+        {
+            get { return m_cClientName; }
+            set { SetValue(ref m_cClientName, value, "cClientName"); }
         }
     }
 }

@@ -23,7 +23,7 @@ namespace Model
         public string ClName { get; set; }
 
         [DataMember]
-        public string Emaildt { get; set; }
+        public DateTime Emaildt { get; set; }
 
         [DataMember]
         public string RptName { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string Sender { get; set; }
 
         [DataMember]
-        public string Transdt { get; set; }
+        public DateTime Transdt { get; set; }
 
         [DataMember]
         public string cBranchCode { get; set; }
@@ -54,5 +54,11 @@ namespace Model
 
         [DataMember]
         public string MailStatus { get; set; }
+
+        [DataMember]
+        public string ClientID { get; set; }
+
+        [DataMember]
+        public string SendOption { get; set; }
     }
 }

@@ -35,13 +35,13 @@ namespace Model
         public System.Data.DataTable TblStrike { get; set; }
 
         [DataMember]
-        public string AsonDate { get; set; }
+        public DateTime AsonDate { get; set; }
 
         [DataMember]
         public string BonusMul { get; set; }
 
         [DataMember]
-        public string Date { get; set; }
+        public DateTime Date { get; set; }
 
         [DataMember]
         public string ExchBooktypeSEBIMTF { get; set; }
@@ -65,7 +65,7 @@ namespace Model
         public bool Inclquantity { get; set; }
 
         [DataMember]
-        public string LedgerDate { get; set; }
+        public DateTime LedgerDate { get; set; }
 
         [DataMember]
         public bool ModFacVal { get; set; }
@@ -80,7 +80,7 @@ namespace Model
         public bool ParSett { get; set; }
 
         [DataMember]
-        public string PreviousDate { get; set; }
+        public DateTime PreviousDate { get; set; }
 
         [DataMember]
         public string Reduction { get; set; }
@@ -89,7 +89,7 @@ namespace Model
         public string Scrip { get; set; }
 
         [DataMember]
-        public string StockValDt { get; set; }
+        public DateTime StockValDt { get; set; }
 
         [DataMember]
         public string UDS1 { get; set; }

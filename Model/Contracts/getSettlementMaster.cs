@@ -32,7 +32,7 @@ namespace Model
         public string SEGMENTPERMITTED { get; set; }
 
         [DataMember]
-        public DateTime? PAYOUT_DATE_S { get; set; }
+        public DateTime PAYOUT_DATE_S { get; set; }
 
         [DataMember]
         public string REDMFILE { get; set; }
@@ -83,10 +83,10 @@ namespace Model
         public int NSEGMENT { get; set; }
 
         [DataMember]
-        public string PAYIN_DATE_S { get; set; }
+        public DateTime PAYIN_DATE_S { get; set; }
 
         [DataMember]
-        public string PAYOUT_DATE_F { get; set; }
+        public DateTime PAYOUT_DATE_F { get; set; }
 
         [DataMember]
         public DateTime? SELECTCLDATE { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class modNBFCtoPOAdetails
     {
         [DataMember]
-        public string NSTKAVAILABLE { get; set; }
+        public double? NSTKAVAILABLE { get; set; }
 
         [DataMember]
-        public string NSTKPICKUP { get; set; }
+        public double? NSTKPICKUP { get; set; }
 
         [DataMember]
         public int Indexvalue { get; set; }

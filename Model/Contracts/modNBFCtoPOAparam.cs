@@ -34,10 +34,10 @@ namespace Model
             set { SetValue(ref m_SelectedDp, value, "SelectedDp"); }
         }
 
-        private string m_SelectedBeneficiary;
+        private GetBenMaster m_SelectedBeneficiary;
 
         [DataMember]
-        public string SelectedBeneficiary
+        public GetBenMaster SelectedBeneficiary
         {
             get { return m_SelectedBeneficiary; }
             set { SetValue(ref m_SelectedBeneficiary, value, "SelectedBeneficiary"); }
@@ -187,19 +187,19 @@ namespace Model
             set { SetValue(ref m_tdPledgedate, value, "tdPledgedate"); }
         }
 
-        private string m_tdSpandate;
+        private DateTime m_tdSpandate;
 
         [DataMember]
-        public string tdSpandate
+        public DateTime tdSpandate
         {
             get { return m_tdSpandate; }
             set { SetValue(ref m_tdSpandate, value, "tdSpandate"); }
         }
 
-        private string m_tdTranplus2date;
+        private DateTime m_tdTranplus2date;
 
         [DataMember]
-        public string tdTranplus2date
+        public DateTime tdTranplus2date
         {
             get { return m_tdTranplus2date; }
             set { SetValue(ref m_tdTranplus2date, value, "tdTranplus2date"); }
