@@ -8,10 +8,10 @@ namespace Model
     public class BankGuarantee
     {
         [DataMember]
-        public string NBANKGUARANTEE { get; set; }
+        public double NBANKGUARANTEE { get; set; }
 
         [DataMember]
-        public string NFDRVALUE { get; set; }
+        public double NFDRVALUE { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }

@@ -11,13 +11,13 @@ namespace Model
         public double QUANTITY { get; set; }
 
         [DataMember]
-        public string NMARKETRATE { get; set; }
+        public double NMARKETRATE { get; set; }
 
         [DataMember]
         public int NSTOCKPICKUP { get; set; }
 
         [DataMember]
-        public string NVALFACTOR { get; set; }
+        public double NVALFACTOR { get; set; }
 
         [DataMember]
         public string CISINCODE { get; set; }

@@ -11,19 +11,19 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NVALUE { get; set; }
+        public double NVALUE { get; set; }
 
         [DataMember]
         public string CSCRIPNAME { get; set; }
 
         [DataMember]
-        public string NMARKETRATE { get; set; }
+        public double NMARKETRATE { get; set; }
 
         [DataMember]
-        public string NTODEL { get; set; }
+        public double NTODEL { get; set; }
 
         [DataMember]
-        public string NVALFACTOR { get; set; }
+        public double NVALFACTOR { get; set; }
 
         [DataMember]
         public string CISINCODE { get; set; }
@@ -32,6 +32,6 @@ namespace Model
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string NPLEDGEQTY { get; set; }
+        public double NPLEDGEQTY { get; set; }
     }
 }

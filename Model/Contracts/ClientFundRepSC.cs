@@ -11,10 +11,10 @@ namespace Model
         public string cExch { get; set; }
 
         [DataMember]
-        public string dInstitutional { get; set; }
+        public double dInstitutional { get; set; }
 
         [DataMember]
-        public string dMarginFund { get; set; }
+        public double dMarginFund { get; set; }
 
         [DataMember]
         public double dTotFund { get; set; }

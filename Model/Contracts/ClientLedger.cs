@@ -23,7 +23,7 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string NCOLLATERAL { get; set; }
+        public double NCOLLATERAL { get; set; }
 
         [DataMember]
         public double NCREDITMARGIN { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public double NCURBALANCE { get; set; }
 
         [DataMember]
-        public string NPLEDGEVALUE { get; set; }
+        public double NPLEDGEVALUE { get; set; }
 
         [DataMember]
         public double NSECURITYVALUE { get; set; }
@@ -50,19 +50,19 @@ namespace Model
         public string CACTIVE { get; set; }
 
         [DataMember]
-        public string NFUNDRETAIN { get; set; }
+        public double NFUNDRETAIN { get; set; }
 
         [DataMember]
-        public string NFUNDSETTLECHECK { get; set; }
+        public double NFUNDSETTLECHECK { get; set; }
 
         [DataMember]
-        public string NMARGINAFTERPLEDGE { get; set; }
+        public double NMARGINAFTERPLEDGE { get; set; }
 
         [DataMember]
-        public string NSECBEFORE { get; set; }
+        public double NSECBEFORE { get; set; }
 
         [DataMember]
-        public string NTOTALBALANCE { get; set; }
+        public double NTOTALBALANCE { get; set; }
 
         [DataMember]
         public string nBalancemargin { get; set; }
@@ -116,6 +116,6 @@ namespace Model
         public string CZONAME { get; set; }
 
         [DataMember]
-        public string NCURRENTBALANCE { get; set; }
+        public double NCURRENTBALANCE { get; set; }
     }
 }

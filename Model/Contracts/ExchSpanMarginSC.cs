@@ -394,10 +394,10 @@ namespace Model
             set { SetValue(ref m_DCLDATE, value, "DCLDATE"); }
         }
 
-        private string m_DEXCUTIONDT;
+        private DateTime m_DEXCUTIONDT;
 
         [DataMember]
-        public string DEXCUTIONDT
+        public DateTime DEXCUTIONDT
         {
             get { return m_DEXCUTIONDT; }
             set { SetValue(ref m_DEXCUTIONDT, value, "DEXCUTIONDT"); }

@@ -14,6 +14,6 @@ namespace Model
         public string CYNFLAG { get; set; }
 
         [DataMember]
-        public string NROLEMENUNIQUEID { get; set; }
+        public long NROLEMENUNIQUEID { get; set; }
     }
 }

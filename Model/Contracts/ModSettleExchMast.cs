@@ -71,7 +71,7 @@ namespace Model
         public bool IsFileExists { get; set; }
 
         [DataMember]
-        public string PAYOUT_DATE_S { get; set; }
+        public DateTime PAYOUT_DATE_S { get; set; }
 
         [DataMember]
         public string tcPayoutFile { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class PayoutDetails
     {
         [DataMember]
-        public string NVALUE { get; set; }
+        public double NVALUE { get; set; }
 
         [DataMember]
         public string CSCRIPNAME { get; set; }
@@ -20,15 +20,15 @@ namespace Model
         public string CISINCODE { get; set; }
 
         [DataMember]
-        public string NMARKET { get; set; }
+        public double NMARKET { get; set; }
 
         [DataMember]
-        public string NQUANTITY { get; set; }
+        public double NQUANTITY { get; set; }
 
         [DataMember]
-        public string NVALFACTOR { get; set; }
+        public double NVALFACTOR { get; set; }
 
         [DataMember]
-        public string NRELEASEVALUE { get; set; }
+        public double NRELEASEVALUE { get; set; }
     }
 }

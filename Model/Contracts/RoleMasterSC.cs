@@ -14,7 +14,7 @@ namespace Model
         public long NMENUINDEX { get; set; }
 
         [DataMember]
-        public string NROLEINDEX { get; set; }
+        public long NROLEINDEX { get; set; }
 
         [DataMember]
         public string CROLENAME { get; set; }

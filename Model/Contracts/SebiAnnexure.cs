@@ -11,7 +11,7 @@ namespace Model
         public double NCHARGEAMOUNT { get; set; }
 
         [DataMember]
-        public string NINTEREST { get; set; }
+        public double NINTEREST { get; set; }
 
         [DataMember]
         public double NCURBALANCECR { get; set; }
@@ -20,7 +20,7 @@ namespace Model
         public double NCURBALANCE { get; set; }
 
         [DataMember]
-        public string NFUNDRETAIN { get; set; }
+        public double NFUNDRETAIN { get; set; }
 
         [DataMember]
         public string ClientCode { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public double NCOLATERALDR { get; set; }
 
         [DataMember]
-        public string NFUNDRETAINCLIENT { get; set; }
+        public double NFUNDRETAINCLIENT { get; set; }
 
         [DataMember]
         public double NSECURITYVALUE { get; set; }
@@ -50,43 +50,43 @@ namespace Model
         public string BranchCode { get; set; }
 
         [DataMember]
-        public string NDELAYPAY_ADOC_CHG { get; set; }
+        public double NDELAYPAY_ADOC_CHG { get; set; }
 
         [DataMember]
-        public string NNSECUROSOBL { get; set; }
+        public double NNSECUROSOBL { get; set; }
 
         [DataMember]
-        public string NNSECURT1BAL { get; set; }
+        public double NNSECURT1BAL { get; set; }
 
         [DataMember]
-        public string NNSEFOSOBL { get; set; }
+        public double NNSEFOSOBL { get; set; }
 
         [DataMember]
-        public string NNSEFT1BAL { get; set; }
+        public double NNSEFT1BAL { get; set; }
 
         [DataMember]
-        public string NNSEOSOBL { get; set; }
+        public double NNSEOSOBL { get; set; }
 
         [DataMember]
-        public string NNSET1BAL { get; set; }
+        public double NNSET1BAL { get; set; }
 
         [DataMember]
-        public string NOTHEROSOBL { get; set; }
+        public double NOTHEROSOBL { get; set; }
 
         [DataMember]
         public double NOTHERT1BAL { get; set; }
 
         [DataMember]
-        public string NSTOCKPAYIN { get; set; }
+        public double NSTOCKPAYIN { get; set; }
 
         [DataMember]
         public string DematAccountNo { get; set; }
 
         [DataMember]
-        public string NBANKGUARANTEE { get; set; }
+        public double NBANKGUARANTEE { get; set; }
 
         [DataMember]
-        public string NFDRVALUE { get; set; }
+        public double NFDRVALUE { get; set; }
 
         [DataMember]
         public double NFUNDSETTLE { get; set; }
@@ -95,22 +95,22 @@ namespace Model
         public double NFUTURESETTLE { get; set; }
 
         [DataMember]
-        public string NMARGINAFTERPLEDGE { get; set; }
+        public double NMARGINAFTERPLEDGE { get; set; }
 
         [DataMember]
-        public string NPAYOUT { get; set; }
+        public double NPAYOUT { get; set; }
 
         [DataMember]
-        public string NRETENTION { get; set; }
+        public double NRETENTION { get; set; }
 
         [DataMember]
-        public string NSECBEFORE { get; set; }
+        public double NSECBEFORE { get; set; }
 
         [DataMember]
         public double NSECSETTLE { get; set; }
 
         [DataMember]
-        public string NTOTALBALANCE { get; set; }
+        public double NTOTALBALANCE { get; set; }
 
         [DataMember]
         public double NTOTALCR { get; set; }
@@ -125,10 +125,10 @@ namespace Model
         public double NTOTALSECDR { get; set; }
 
         [DataMember]
-        public string NTOTRETENTION { get; set; }
+        public double NTOTRETENTION { get; set; }
 
         [DataMember]
-        public string NTOTSECRELEASE { get; set; }
+        public double NTOTSECRELEASE { get; set; }
 
         [DataMember]
         public string nBalancemargin { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class tblInterest
     {
         [DataMember]
-        public string NINTEREST { get; set; }
+        public double NINTEREST { get; set; }
 
         [DataMember]
         public string CCLIENTCODE { get; set; }
