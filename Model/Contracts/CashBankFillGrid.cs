@@ -89,6 +89,6 @@ namespace Model
         public bool ClientBankDet { get; set; }
 
         [DataMember]
-        public string VoucherDate { get; set; }
+        public DateTime VoucherDate { get; set; }
     }
 }

@@ -97,10 +97,10 @@ namespace Model
             set { SetValue(ref m_IntroCode, value, "IntroCode"); }
         }
 
-        private string m_NRowhandle;
+        private int m_NRowhandle;
 
         [DataMember]
-        public string NRowhandle
+        public int NRowhandle
         {
             get { return m_NRowhandle; }
             set { SetValue(ref m_NRowhandle, value, "NRowhandle"); }

@@ -8,7 +8,7 @@ namespace Model
     public class EmailCount
     {
         [DataMember]
-        public string Count { get; set; }
+        public int Count { get; set; }
 
         [DataMember]
         public string Status { get; set; }

@@ -98,7 +98,7 @@ namespace Model
         public string SETASDEFAULT { get; set; }
 
         [DataMember]
-        public string SETTLEVALLAN { get; set; }
+        public decimal SETTLEVALLAN { get; set; }
 
         [DataMember]
         public string SHORT { get; set; }

@@ -119,7 +119,7 @@ namespace Model
         public string tcBookType { get; set; }
 
         [DataMember]
-        public string tcSettlement { get; set; }
+        public int tcSettlement { get; set; }
 
         [DataMember]
         public string tcXmlFileName { get; set; }
@@ -137,7 +137,7 @@ namespace Model
         public int tnAcrosssegment { get; set; }
 
         [DataMember]
-        public string tnProductCode { get; set; }
+        public int tnProductCode { get; set; }
 
         [DataMember]
         public int tnignoreseperatescrip { get; set; }
