@@ -53,10 +53,10 @@ namespace Model
         public string DPCodeandID { get; set; }
 
         [DataMember]
-        public string iActiveStatus { get; set; }
+        public int iActiveStatus { get; set; }
 
         [DataMember]
-        public string iTranStatus { get; set; }
+        public int iTranStatus { get; set; }
 
         [DataMember]
         public string BENFID { get; set; }

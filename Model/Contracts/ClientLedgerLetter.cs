@@ -11,7 +11,7 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public string isEconfirmation { get; set; }
+        public bool isEconfirmation { get; set; }
 
         [DataMember]
         public string DematAccountNo { get; set; }

@@ -23,7 +23,7 @@ namespace Model
         public string CFIRMNUMBER { get; set; }
 
         [DataMember]
-        public string Status { get; set; }
+        public EmailSendingStatus Status { get; set; }
 
         [DataMember]
         public string CBRANCHCODE { get; set; }

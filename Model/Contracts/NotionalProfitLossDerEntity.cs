@@ -56,7 +56,7 @@ namespace Model
         public string DEMAT { get; set; }
 
         [DataMember]
-        public string SCRIPCODE { get; set; }
+        public int SCRIPCODE { get; set; }
 
         [DataMember]
         public string SendSMS { get; set; }

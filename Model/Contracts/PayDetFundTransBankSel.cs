@@ -8,7 +8,7 @@ namespace Model
     public class PayDetFundTransBankSel
     {
         [DataMember]
-        public Getsegmentmaster ClearingBanks { get; set; }
+        public List<Getsegmentmaster> ClearingBanks { get; set; }
 
         [DataMember]
         public string EXCHANGECODE { get; set; }
