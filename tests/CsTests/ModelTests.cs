@@ -113,5 +113,24 @@ namespace CsTests
 
             Assert.Equal(new System.DateTime(2024, 3, 31), copy.transactionDate);
         }
+
+        [Fact]
+        public void ModelConverters_GiveTheDefaultOrNullForAMissingValue()
+        {
+            Assert.Equal(0, ModelConverters.Int32(System.DBNull.Value));
+            Assert.Equal(default(System.DateTime), ModelConverters.DateTime(""));
+            Assert.Null(ModelConverters.NullableDateTime(System.DBNull.Value));
+            Assert.Null(ModelConverters.Nullable.Int32(""));
+            Assert.Null(ModelConverters.Byte(System.DBNull.Value));
+            Assert.False(ModelConverters.Boolean(System.DBNull.Value));
+        }
+
+        [Fact]
+        public void ModelConverters_StringTrimsTheColumnPaddingAndStringWithoutTrimKeepsIt()
+        {
+            Assert.Equal("C1", ModelConverters.String("C1   "));
+            Assert.Equal("C1   ", ModelConverters.StringWithoutTrim("C1   "));
+            Assert.Equal(string.Empty, ModelConverters.String(System.DBNull.Value));
+        }
     }
 }
