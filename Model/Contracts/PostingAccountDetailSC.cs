@@ -17,6 +17,6 @@ namespace Model
         public string icPostingAccount { get; set; }
 
         [DataMember]
-        public string inOptionselected { get; set; }
+        public int inOptionselected { get; set; }
     }
 }

@@ -35,6 +35,6 @@ namespace Model
         public string instartchqnumber { get; set; }
 
         [DataMember]
-        public string intotalpages { get; set; }
+        public long intotalpages { get; set; }
     }
 }
