@@ -14,7 +14,7 @@ namespace Model
         public string MarginType { get; set; }
 
         [DataMember]
-        public int? NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public int RiskID { get; set; }
