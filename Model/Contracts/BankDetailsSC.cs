@@ -53,7 +53,7 @@ namespace Model
         public string Crtgsname { get; set; }
 
         [DataMember]
-        public string Nproductcode { get; set; }
+        public int Nproductcode { get; set; }
 
         [DataMember]
         public string cMaskedbankactno { get; set; }

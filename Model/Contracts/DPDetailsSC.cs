@@ -106,10 +106,10 @@ namespace Model
             set { SetValue(ref m_Ndefault, value, "Ndefault"); }
         }
 
-        private short m_Productcode;
+        private int m_Productcode;
 
         [DataMember]
-        public short Productcode
+        public int Productcode
         {
             get { return m_Productcode; }
             set { SetValue(ref m_Productcode, value, "Productcode"); }

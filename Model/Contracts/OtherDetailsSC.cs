@@ -32,7 +32,7 @@ namespace Model
         public string Cclientpaycategory { get; set; }
 
         [DataMember]
-        public string NElectronilgoldreceipt { get; set; }
+        public bool NElectronilgoldreceipt { get; set; }
 
         [DataMember]
         public bool Cenableexchmarginrules { get; set; }
@@ -56,7 +56,7 @@ namespace Model
         public bool Cprintcontract { get; set; }
 
         [DataMember]
-        public string NEntityIdNo { get; set; }
+        public int NEntityIdNo { get; set; }
 
         [DataMember]
         public int NInternetsoftware { get; set; }
