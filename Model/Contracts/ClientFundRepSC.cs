@@ -11,13 +11,13 @@ namespace Model
         public string cExch { get; set; }
 
         [DataMember]
-        public string dInstitutional { get; set; }
+        public double dInstitutional { get; set; }
 
         [DataMember]
-        public string dMarginFund { get; set; }
+        public double dMarginFund { get; set; }
 
         [DataMember]
-        public string dTotFund { get; set; }
+        public double dTotFund { get; set; }
 
         [DataMember]
         public string dTranDate { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string ClientDetails { get; set; }
+        public byte[] ClientDetails { get; set; }
 
         [DataMember]
         public string ErrorDescription { get; set; }
@@ -23,7 +23,7 @@ namespace Model
         public string CFIRMNUMBER { get; set; }
 
         [DataMember]
-        public string Status { get; set; }
+        public EmailSendingStatus Status { get; set; }
 
         [DataMember]
         public string CBRANCHCODE { get; set; }

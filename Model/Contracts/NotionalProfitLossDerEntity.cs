@@ -56,13 +56,13 @@ namespace Model
         public string DEMAT { get; set; }
 
         [DataMember]
-        public string SCRIPCODE { get; set; }
+        public int SCRIPCODE { get; set; }
 
         [DataMember]
         public string SendSMS { get; set; }
 
         [DataMember]
-        public string StockExchangeCode { get; set; }
+        public int StockExchangeCode { get; set; }
 
         [DataMember]
         public DateTime? TransactionDate { get; set; }

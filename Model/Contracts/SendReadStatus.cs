@@ -23,7 +23,7 @@ namespace Model
         public string ClName { get; set; }
 
         [DataMember]
-        public string Emaildt { get; set; }
+        public DateTime Emaildt { get; set; }
 
         [DataMember]
         public string RptName { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string Sender { get; set; }
 
         [DataMember]
-        public string Transdt { get; set; }
+        public DateTime Transdt { get; set; }
 
         [DataMember]
         public string cBranchCode { get; set; }
@@ -42,5 +42,23 @@ namespace Model
 
         [DataMember]
         public string cStatus { get; set; }
+
+        [DataMember]
+        public string ReportId { get; set; }
+
+        [DataMember]
+        public string ClientCode { get; set; }
+
+        [DataMember]
+        public string EmailStatus { get; set; }
+
+        [DataMember]
+        public string MailStatus { get; set; }
+
+        [DataMember]
+        public string ClientID { get; set; }
+
+        [DataMember]
+        public string SendOption { get; set; }
     }
 }
