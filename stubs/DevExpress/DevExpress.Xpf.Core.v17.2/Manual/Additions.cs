@@ -59,7 +59,6 @@ namespace DevExpress.Xpf.Grid
         public bool SearchPanelClearOnClose { get; set; }
         public DataTemplate RowIndicatorContentTemplate { get; set; }
         public DataTemplate ColumnHeaderCustomizationAreaTemplate { get; set; }
-        public IList SelectedRows { get; } = new List<object>();
         public IList<GridColumn> GroupedColumns { get; } = new List<GridColumn>();
         public GridControl GridControl { get; set; }
     }

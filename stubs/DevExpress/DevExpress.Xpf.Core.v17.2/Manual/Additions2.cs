@@ -398,3 +398,34 @@ namespace DevExpress.Xpf.Bars
         public bool ShowDragWidget { get; set; }
     }
 }
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class DataViewBase
+    {
+        public System.Collections.IList SelectedRows { get; } = new List<object>();
+    }
+
+    public partial class RowEventArgs
+    {
+        public new DataViewBase Source { get; set; }
+    }
+
+    public partial class RowDoubleClickEventArgs
+    {
+        public new DataViewBase Source { get; set; }
+    }
+
+    public partial class FocusedColumnChangedEventArgs
+    {
+        public new DataViewBase Source { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class PasswordBoxEdit
+    {
+        public string Password { get; set; }
+    }
+}
