@@ -429,3 +429,13 @@ namespace DevExpress.Xpf.Editors
         public string Password { get; set; }
     }
 }
+
+namespace DevExpress.Xpf.Core
+{
+    public static partial class ThemeManager
+    {
+        public static readonly RoutedEvent ThemeChangedEvent = null;
+        public static void AddThemeChangedHandler(DependencyObject element, ThemeChangedRoutedEventHandler handler) { }
+        public static void RemoveThemeChangedHandler(DependencyObject element, ThemeChangedRoutedEventHandler handler) { }
+    }
+}
