@@ -439,3 +439,61 @@ namespace DevExpress.Xpf.Core
         public static void RemoveThemeChangedHandler(DependencyObject element, ThemeChangedRoutedEventHandler handler) { }
     }
 }
+
+namespace DevExpress.Xpf.Bars
+{
+    public partial class Bar
+    {
+        public BarItemLinkCollection ItemLinks { get; } = new BarItemLinkCollection();
+        public bool IsMainMenu { get; set; }
+    }
+
+    public partial class BarSubItem
+    {
+        public BarItemLinkCollection ItemLinks { get; } = new BarItemLinkCollection();
+    }
+
+    public class BarStaticItemLink : BarItemLink
+    {
+    }
+}
+
+namespace DevExpress.Xpf.Docking.Base
+{
+    public delegate void DockItemActivatedEventHandler(object sender, DockItemActivatedEventArgs e);
+}
+
+namespace DevExpress.Xpf.Docking
+{
+    public partial class DockLayoutManager
+    {
+        public event DevExpress.Xpf.Docking.Base.DockItemActivatedEventHandler DockItemActivated;
+    }
+}
+
+namespace DevExpress.Xpf.Core.ReflectionExtensions
+{
+    public static class TypeWrapperExtensions
+    {
+        public static T Wrap<T>(this Type type) { return default(T); }
+    }
+}
+
+namespace DevExpress.Xpf.Core.ReflectionExtensions.Attributes
+{
+    public class WrapperAttribute : Attribute { }
+
+    public class BindingFlagsAttribute : Attribute
+    {
+        public BindingFlagsAttribute(System.Reflection.BindingFlags flags) { Flags = flags; }
+        public System.Reflection.BindingFlags Flags { get; }
+    }
+
+    public class FieldAccessorAttribute : Attribute { }
+
+    public class NameAttribute : Attribute
+    {
+        public NameAttribute(string name) { Name = name; }
+        public string Name { get; }
+    }
+}
