@@ -497,3 +497,17 @@ namespace DevExpress.Xpf.Core.ReflectionExtensions.Attributes
         public string Name { get; }
     }
 }
+
+namespace DevExpress.Xpf.Core
+{
+    public partial class ContentControlBase
+    {
+        protected ControlControllerBase Controller { get; } = new ControlControllerBase();
+    }
+
+    public class ControlControllerBase
+    {
+        public bool IsMouseLeftButtonDown { get; set; }
+        public bool IsMouseEntered { get; set; }
+    }
+}
