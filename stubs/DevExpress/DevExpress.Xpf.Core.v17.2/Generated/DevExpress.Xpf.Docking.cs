@@ -12,7 +12,7 @@ namespace DevExpress.Xpf.Docking
         public DevExpress.Xpf.Docking.ClosingBehavior ClosingBehavior { get; set; }
         public bool ShowPinButton { get; set; }
         public bool FloatOnDoubleClick { get; set; }
-        public object CustomizationCaption { get; set; }
+        public string CustomizationCaption { get; set; }
         public bool Closed { get; set; }
         public bool ShowCloseButton { get; set; }
         public bool IsActive { get; set; }

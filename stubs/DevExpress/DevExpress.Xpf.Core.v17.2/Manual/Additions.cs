@@ -252,7 +252,7 @@ namespace DevExpress.Xpf.Docking
 
     public partial class BaseLayoutItem
     {
-        public object CustomizationCaption { get; set; }
+        public string CustomizationCaption { get; set; }
     }
 }
 

@@ -511,3 +511,11 @@ namespace DevExpress.Xpf.Core
         public bool IsMouseEntered { get; set; }
     }
 }
+
+namespace DevExpress.Xpf.Docking
+{
+    public static class DockLayoutManagerExtension
+    {
+        public static BaseLayoutItem[] GetItems(this DockLayoutManager manager) { return new BaseLayoutItem[0]; }
+    }
+}
