@@ -398,3 +398,124 @@ namespace DevExpress.Xpf.Bars
         public bool ShowDragWidget { get; set; }
     }
 }
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class DataViewBase
+    {
+        public System.Collections.IList SelectedRows { get; } = new List<object>();
+    }
+
+    public partial class RowEventArgs
+    {
+        public new DataViewBase Source { get; set; }
+    }
+
+    public partial class RowDoubleClickEventArgs
+    {
+        public new DataViewBase Source { get; set; }
+    }
+
+    public partial class FocusedColumnChangedEventArgs
+    {
+        public new DataViewBase Source { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class PasswordBoxEdit
+    {
+        public string Password { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Core
+{
+    public static partial class ThemeManager
+    {
+        public static readonly RoutedEvent ThemeChangedEvent = null;
+        public static void AddThemeChangedHandler(DependencyObject element, ThemeChangedRoutedEventHandler handler) { }
+        public static void RemoveThemeChangedHandler(DependencyObject element, ThemeChangedRoutedEventHandler handler) { }
+    }
+}
+
+namespace DevExpress.Xpf.Bars
+{
+    public partial class Bar
+    {
+        public BarItemLinkCollection ItemLinks { get; } = new BarItemLinkCollection();
+        public bool IsMainMenu { get; set; }
+    }
+
+    public partial class BarSubItem
+    {
+        public BarItemLinkCollection ItemLinks { get; } = new BarItemLinkCollection();
+    }
+
+    public class BarStaticItemLink : BarItemLink
+    {
+    }
+}
+
+namespace DevExpress.Xpf.Docking.Base
+{
+    public delegate void DockItemActivatedEventHandler(object sender, DockItemActivatedEventArgs e);
+}
+
+namespace DevExpress.Xpf.Docking
+{
+    public partial class DockLayoutManager
+    {
+        public event DevExpress.Xpf.Docking.Base.DockItemActivatedEventHandler DockItemActivated;
+    }
+}
+
+namespace DevExpress.Xpf.Core.ReflectionExtensions
+{
+    public static class TypeWrapperExtensions
+    {
+        public static T Wrap<T>(this Type type) { return default(T); }
+    }
+}
+
+namespace DevExpress.Xpf.Core.ReflectionExtensions.Attributes
+{
+    public class WrapperAttribute : Attribute { }
+
+    public class BindingFlagsAttribute : Attribute
+    {
+        public BindingFlagsAttribute(System.Reflection.BindingFlags flags) { Flags = flags; }
+        public System.Reflection.BindingFlags Flags { get; }
+    }
+
+    public class FieldAccessorAttribute : Attribute { }
+
+    public class NameAttribute : Attribute
+    {
+        public NameAttribute(string name) { Name = name; }
+        public string Name { get; }
+    }
+}
+
+namespace DevExpress.Xpf.Core
+{
+    public partial class ContentControlBase
+    {
+        protected ControlControllerBase Controller { get; } = new ControlControllerBase();
+    }
+
+    public class ControlControllerBase
+    {
+        public bool IsMouseLeftButtonDown { get; set; }
+        public bool IsMouseEntered { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Docking
+{
+    public static class DockLayoutManagerExtension
+    {
+        public static BaseLayoutItem[] GetItems(this DockLayoutManager manager) { return new BaseLayoutItem[0]; }
+    }
+}
