@@ -19,13 +19,10 @@ namespace FenraTo.ClientMaster
     using DevExpress.Xpf.LayoutControl;
     using DevExpress.Xpf.Docking;
     using System.Windows.Threading;
-    using LD.Model;
     using DevExpress.Xpf.Ribbon;
     using DevExpress.Xpf.Bars;
     using DevExpress.Xpf.Core;
     using DevExpress.XtraPrinting;
-    using LD.Model.Reports;
-    using LD.Model.Resources;
 
     public partial class BankDetails : BaseControl, IBaseControl
     {

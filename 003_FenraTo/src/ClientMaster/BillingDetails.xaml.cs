@@ -4,7 +4,6 @@ using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Printing;
 using FenraTo.MasterProxy;
 using FenraTo.Master;
-using FenraTo.Submaster;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -15,8 +14,6 @@ using System.Windows.Documents;
 using System.Windows.Input;
 using Model;
 using FenraTo.ClientMaster.Helper;
-using FenraTo.DorvoTor;
-using FenraTo.EvnoNia;
 namespace FenraTo.ClientMaster
 
 {
@@ -237,7 +234,7 @@ namespace FenraTo.ClientMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -279,7 +276,7 @@ namespace FenraTo.ClientMaster
             catch (Exception ex)
             {
                 btnPath.IsEnabled = true;
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
         }
@@ -304,7 +301,7 @@ namespace FenraTo.ClientMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         void UploadProgressBar_TotalUploadCompleted(object sender, EventArgs e)
@@ -318,7 +315,7 @@ namespace FenraTo.ClientMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -428,7 +425,7 @@ namespace FenraTo.ClientMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
         }
@@ -465,7 +462,7 @@ namespace FenraTo.ClientMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
         }
@@ -492,7 +489,7 @@ namespace FenraTo.ClientMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
         }

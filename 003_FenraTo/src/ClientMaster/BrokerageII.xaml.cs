@@ -8,7 +8,6 @@ using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Editors.Settings;
 using Model;
 using AppControls;
-using FenraTo.EvnoNia;
 
 namespace FenraTo.ClientMaster
 {
@@ -791,7 +790,7 @@ namespace FenraTo.ClientMaster
             catch (Exception ex)
             {
                 // Errors here, including a missing subscriber, are logged and not rethrown.
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -807,7 +806,7 @@ namespace FenraTo.ClientMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 

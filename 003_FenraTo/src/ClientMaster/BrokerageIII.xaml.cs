@@ -1,4 +1,3 @@
-using LDMain.Helper;
 using System;
 using System.Windows;
 using System.Windows.Controls;
@@ -6,7 +5,7 @@ using System.Collections.Generic;
 using FenraTo.MasterProxy;
 using System.Linq;
 using AppControls;
-using LD.Model;
+using Model;
 using FenraTo.ClientMaster.Helper;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Grid.LookUp;

@@ -6,7 +6,6 @@ using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Bars;
 using Model;
 using FenraTo.ClientMaster;
-using LDLib;
 using FenraTo;
 using DevExpress.Xpf.Grid;
 using AppControls;

@@ -28,13 +28,13 @@ namespace FenraTo.ClientMaster
 
                 // The match relies on ToString() returning the full type name, so renaming or
                 // moving one of these classes silently makes its tab reload the record again.
-                if (DocPanel.ToString() != "LDMain.Master.BrokerageMaster.NormalBrokerage"
-                    && DocPanel.ToString() != "LDMain.Master.BrokerageMaster.DeliveryBrokerage"
-                    && DocPanel.ToString() != "LDMain.Master.ExtraChargesMaster.GlobalCharges"
-                    && DocPanel.ToString() != "LDMain.Master.BrokerageMaster.TurnOverBrokerage"
-                    && DocPanel.ToString() != "LDMain.Master.BrokerageMaster.CarryForwardBrokerage"
-                    && DocPanel.ToString() != "LDMain.Master.SetupAccounts"
-                    && DocPanel.ToString() != "LDMain.MISReports.ClientBrokerageSlabDetail")
+                if (DocPanel.ToString() != "FenraTo.Master.BrokerageMaster.NormalBrokerage"
+                    && DocPanel.ToString() != "FenraTo.Master.BrokerageMaster.DeliveryBrokerage"
+                    && DocPanel.ToString() != "FenraTo.Master.ExtraChargesMaster.GlobalCharges"
+                    && DocPanel.ToString() != "FenraTo.Master.BrokerageMaster.TurnOverBrokerage"
+                    && DocPanel.ToString() != "FenraTo.Master.BrokerageMaster.CarryForwardBrokerage"
+                    && DocPanel.ToString() != "FenraTo.Master.SetupAccounts"
+                    && DocPanel.ToString() != "FenraTo.MISReports.ClientBrokerageSlabDetail")
                 {
                     // Reloads the current record for every tab not excluded above, including
                     // SMSandDirectors, before its read-only state is set.
@@ -42,7 +42,7 @@ namespace FenraTo.ClientMaster
                 }
 
 
-                if (DocPanel.ToString() == "LDMain.ClientMaster.SMSandDirectors")
+                if (DocPanel.ToString() == "FenraTo.ClientMaster.SMSandDirectors")
                 {
                     // The messaging and directors tab is editable only while CurrCRUDState is
                     // exactly "Inserted" or "Updated"; any other value, including null, locks it.

@@ -8,7 +8,6 @@ using System.Windows.Input;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Core;
 using TalteTra;
-using LDAddon.bll.Client_Setup;
 using AppControls;
 using FenraTo.MasterProxy;
 using FenraTo.Master.BrokerageMaster;
@@ -24,7 +23,7 @@ namespace FenraTo.ClientMaster
 
         private void bbDerivatives_ItemClick(object sender, ItemClickEventArgs e)
         {
-            GenerateForm(Model.FormName.Derivatives, new Derivatives());
+            GenerateForm(FenraTo.ClientMaster.FormName.Derivatives, new Derivatives());
 
         }
         private void bbNominee_ItemClick(object sender, ItemClickEventArgs e)
@@ -35,7 +34,7 @@ namespace FenraTo.ClientMaster
                 _MinorDetails = new MinorDetails(ClientInformationContext);
 
 
-            GenerateForm(Model.FormName.NomineeDetails, _MinorDetails);
+            GenerateForm(FenraTo.ClientMaster.FormName.NomineeDetails, _MinorDetails);
 
             // This pattern repeats in the handlers below. "Inserted" starts a blank entry,
             // "Updated" reloads using the typed client code or, if that is empty, the context's
@@ -65,7 +64,7 @@ namespace FenraTo.ClientMaster
             // instead of loading a record.
             string cashmarginValue = string.Empty;
             cashmarginValue = _BillDetails.txtCashMargin.Text;
-            GenerateForm(Model.FormName.BillingDetails, _BillDetails);
+            GenerateForm(FenraTo.ClientMaster.FormName.BillingDetails, _BillDetails);
             // The handler is detached before it is attached again. The form instance is reused
             // across clicks, so this keeps one subscription and stops the account form from
             // opening several times.
@@ -139,7 +138,7 @@ namespace FenraTo.ClientMaster
                 testcode = new Master.SetupAccounts("ADD", marginCodeValue, BankDetailList, null);
                 // The form is generated before its fields are touched. The read-only flag and the
                 // DataContext are set on the control only after this call.
-                GenerateForm(Model.FormName.SetupAccount, testcode);
+                GenerateForm(FenraTo.ClientMaster.FormName.SetupAccount, testcode);
                 SetupAccountsContext = new Model.GetSetupAccountsMaster
                 {
                     OOWNCODE = _ClientInformation.txtBackofficid.Text + "M",
@@ -222,7 +221,7 @@ namespace FenraTo.ClientMaster
                 {
                     marginCodeValue = _ClientInformation.txtBackofficid.Text;
                     testcode = new Master.SetupAccounts("ADD", marginCodeValue, BankDetailList, null);
-                    GenerateForm(Model.FormName.SetupAccount, testcode);
+                    GenerateForm(FenraTo.ClientMaster.FormName.SetupAccount, testcode);
                     testcode.ctxtAccountsCode.IsReadOnly = false;
                     testcode.LayoutRoot.DataContext = SetupAccountsContext;
                 }
@@ -231,7 +230,7 @@ namespace FenraTo.ClientMaster
                     // The edit path loads the stored account by its margin code through
                     // FetchingRecord and does not apply the context built above.
                     testcode = new Master.SetupAccounts("EDIT", marginCodeValue, BankDetailList, null);
-                    GenerateForm(Model.FormName.SetupAccount, testcode);
+                    GenerateForm(FenraTo.ClientMaster.FormName.SetupAccount, testcode);
                     testcode.FetchingRecord(0, true, marginCodeValue, false);
                 }
             }//for fetching the setup account details based on margincode
@@ -242,7 +241,7 @@ namespace FenraTo.ClientMaster
                 // the reverse of the edit path.
                 testcode = new Master.SetupAccounts(null, null, null, null);
                 testcode.FetchingRecord(0, true, marginCodeValue, false);
-                GenerateForm(Model.FormName.SetupAccount, testcode);
+                GenerateForm(FenraTo.ClientMaster.FormName.SetupAccount, testcode);
             }
         }
 
@@ -264,12 +263,12 @@ namespace FenraTo.ClientMaster
                 else if (_RemissierDetails.grdRemiexch.CurrentColumn.FieldName == "Optionbusiness")
                     Zoomstring = _RemissierDetails.grdRemiexch.GetFocusedRowCellDisplayText("Optionbusiness").ToString();
                 NormalBrokerage _RemissierDetailsZoomUC = new NormalBrokerage(Zoomstring);
-                GenerateForm(Model.FormName.RemiExchZoom, _RemissierDetailsZoomUC);
+                GenerateForm(FenraTo.ClientMaster.FormName.RemiExchZoom, _RemissierDetailsZoomUC);
 
                 DeliveryBrokerage _RemissierDetailsZoomUC1 = new DeliveryBrokerage(Zoomstring);
-                GenerateForm(Model.FormName.RemiExchZoom, _RemissierDetailsZoomUC1);
+                GenerateForm(FenraTo.ClientMaster.FormName.RemiExchZoom, _RemissierDetailsZoomUC1);
             };
-            GenerateForm(Model.FormName.RemissierDetails, _RemissierDetails);
+            GenerateForm(FenraTo.ClientMaster.FormName.RemissierDetails, _RemissierDetails);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 if (CurrCRUDState == "Inserted")
@@ -296,9 +295,9 @@ namespace FenraTo.ClientMaster
             {
                 string Zoomstring = s1.ToString();
                 NormalBrokerage _RemissierDetailsZoomUC = new NormalBrokerage(Zoomstring);
-                GenerateForm(Model.FormName.RemiExchZoom1, _RemissierDetailsZoomUC);
+                GenerateForm(FenraTo.ClientMaster.FormName.RemiExchZoom1, _RemissierDetailsZoomUC);
             };
-            GenerateForm(Model.FormName.RemissierDetails1, _RemissierDetails1);
+            GenerateForm(FenraTo.ClientMaster.FormName.RemissierDetails1, _RemissierDetails1);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 // The remisier form is seeded with the client's branch code when a new client is
@@ -321,7 +320,7 @@ namespace FenraTo.ClientMaster
         {
             if (_ExtraDetails == null)
                 _ExtraDetails = new ExtraDetails();
-            GenerateForm(Model.FormName.ExtraDetails, _ExtraDetails);
+            GenerateForm(FenraTo.ClientMaster.FormName.ExtraDetails, _ExtraDetails);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 if (CurrCRUDState == "Inserted")
@@ -342,7 +341,7 @@ namespace FenraTo.ClientMaster
         {
             if (_ProductDetails == null)
                 _ProductDetails = new ProductSegment();
-            GenerateForm(Model.FormName.SegmentProduct, _ProductDetails);
+            GenerateForm(FenraTo.ClientMaster.FormName.SegmentProduct, _ProductDetails);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 if (CurrCRUDState == "Inserted")
@@ -363,7 +362,7 @@ namespace FenraTo.ClientMaster
         {
             if (_JointHolders == null)
                 _JointHolders = new JointHolders();
-            GenerateForm(Model.FormName.JointHolder, _JointHolders);
+            GenerateForm(FenraTo.ClientMaster.FormName.JointHolder, _JointHolders);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 if (CurrCRUDState == "Inserted")
@@ -384,7 +383,7 @@ namespace FenraTo.ClientMaster
         {
             if (_FatcaDetails == null)
                 _FatcaDetails = new FatcaDetails();
-            GenerateForm(Model.FormName.FATCA, _FatcaDetails);
+            GenerateForm(FenraTo.ClientMaster.FormName.FATCA, _FatcaDetails);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 if (CurrCRUDState == "Inserted")
@@ -405,7 +404,7 @@ namespace FenraTo.ClientMaster
         {
             if (_FatcaDetails1 == null)
                 _FatcaDetails1 = new FatcaDetails1();
-            GenerateForm(Model.FormName.FATCA1, _FatcaDetails1);
+            GenerateForm(FenraTo.ClientMaster.FormName.FATCA1, _FatcaDetails1);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 if (CurrCRUDState == "Inserted")
@@ -426,7 +425,7 @@ namespace FenraTo.ClientMaster
         {
             if (_ShFatcaDetails == null)
                 _ShFatcaDetails = new SecondHolderFatcaDetails();
-            GenerateForm(Model.FormName.SHFATCA, _ShFatcaDetails);
+            GenerateForm(FenraTo.ClientMaster.FormName.SHFATCA, _ShFatcaDetails);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 if (CurrCRUDState == "Inserted")
@@ -447,7 +446,7 @@ namespace FenraTo.ClientMaster
         {
             if (_ThFatcaDetails == null)
                 _ThFatcaDetails = new ThirdHolderFatcaDetails();
-            GenerateForm(Model.FormName.THFATCA, _ThFatcaDetails);
+            GenerateForm(FenraTo.ClientMaster.FormName.THFATCA, _ThFatcaDetails);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 if (CurrCRUDState == "Inserted")
@@ -469,7 +468,7 @@ namespace FenraTo.ClientMaster
         {
             if (_NonIndFatcaDetails == null)
                 _NonIndFatcaDetails = new NonIndFatcaDetails();
-            GenerateForm(Model.FormName.NonIndFatca, _NonIndFatcaDetails);
+            GenerateForm(FenraTo.ClientMaster.FormName.NonIndFatca, _NonIndFatcaDetails);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 if (CurrCRUDState == "Inserted")

@@ -13,7 +13,6 @@ using System.Diagnostics;
 using System.Security.Cryptography;
 using System.Windows.Media.Animation;
 using System.ComponentModel.DataAnnotations;
-using FenraTo.EvnoNia;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Bars;
@@ -267,7 +266,7 @@ namespace FenraTo.ClientMaster
             {
                 // Any failure in key handling is only logged, so a bad keystroke never breaks the
                 // screen.
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion

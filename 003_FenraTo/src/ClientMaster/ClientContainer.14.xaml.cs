@@ -1,9 +1,8 @@
 using System;
 using System.Windows.Controls;
 using AppControls;
-using LD.Model;
+using Model;
 using System.Windows;
-using LDAddon.bll;
 
 namespace FenraTo.ClientMaster
 {

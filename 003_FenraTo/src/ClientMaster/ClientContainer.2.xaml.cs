@@ -7,12 +7,10 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Documents;
 using DevExpress.Xpf.Core;
-using FenraTo.ClientMaster.clsGlobal;
 using System.ServiceModel;
-using FenraTo.ClientMaster.Serialization;
+using Serialization;
 using DevExpress.Xpf.Controls;
-using LD.Model;
-using AppControls.FileNotification;
+using Model;
 
 
 namespace FenraTo.ClientMaster

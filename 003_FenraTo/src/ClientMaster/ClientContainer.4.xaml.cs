@@ -6,11 +6,9 @@ using FenraTo.MasterProxy;
 using AppControls;
 using System.Linq;
 using System.Reflection;
-using LD.DS;
 using FenraTo.ClientMaster.Helper;
 using Model;
 using System.IO;
-using LD.LZ;
 using DevExpress.Xpf.Controls;
 
 namespace FenraTo.ClientMaster

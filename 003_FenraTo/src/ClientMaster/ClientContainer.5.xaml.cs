@@ -8,18 +8,8 @@ using System.Windows.Controls;
 using System.Windows.Documents;
 using System.Windows.Input;
 using AppControls;
-using LD.Bankmanager;
-using LD.Clients;
-using LD.Dialog;
-using LD.Document;
-using LD.InputManager;
-using LD.Printing;
-using LD.SSIManager;
-using SolvoRa.MandateRegis;
-using SolvoRa.ScanCopy;
 using TalteTra;
 using FenraTo.ClientMaster;
-using FenraTo.ClientMaster.UCC;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using Model;
@@ -34,12 +24,9 @@ using DevExpress.Xpf.Docking;
 using DevExpress.Utils;
 using DevExpress.Xpf.Editors;
 using DevExpress.Data.TreeList;
-using LDAddon.bll;
 using DevExpress.Xpf.Core;
-using FenraTo.ClientMaster.Recon;
 using DevExpress.Office.Utils.Internal;
 using DevExpress.Utils.Native;
-using LDAddon.bll.Helpers;
 using DevExpress.Xpf.Grid;
 
 namespace FenraTo.ClientMaster
@@ -97,7 +84,7 @@ namespace FenraTo.ClientMaster
                                 var doc = MDIContainer.SelectedItem as DocumentPanel;
                                 dynamic ctrl = doc.Content;
 
-                                if (ctrl.ToString() == "LDMain.ClientMaster.ClientInformation")                                
+                                if (ctrl.ToString() == "FenraTo.ClientMaster.ClientInformation")                                
                                     ClientInformationContext.IsReadOnly = true;
                                 else
                                     ctrl.IsReadOnly();

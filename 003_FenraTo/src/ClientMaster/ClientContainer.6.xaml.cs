@@ -28,7 +28,7 @@ namespace FenraTo.ClientMaster
             {
                 // Pages are told apart by the full type name their content returns from ToString,
                 // so renaming a page class changes which branch runs.
-                if (((DevExpress.Xpf.Docking.DocumentPanel)((DevExpress.Xpf.Docking.LayoutGroup)MDIContainer).SelectedItem).Content.ToString() != "LDMain.ClientMaster.ClientInformation")
+                if (((DevExpress.Xpf.Docking.DocumentPanel)((DevExpress.Xpf.Docking.LayoutGroup)MDIContainer).SelectedItem).Content.ToString() != "FenraTo.ClientMaster.ClientInformation")
                 {
                     // A back office id typed into the search box takes precedence over the one
                     // held in the loaded client context.
@@ -58,15 +58,15 @@ namespace FenraTo.ClientMaster
             {
                 // Grouping and remisser pages also take the branch code, and the minor page takes
                 // the whole client context.
-                if (((DevExpress.Xpf.Docking.DocumentPanel)((DevExpress.Xpf.Docking.LayoutGroup)MDIContainer).SelectedItem).Content.ToString() == "LDMain.ClientMaster.GroupingDetails")
+                if (((DevExpress.Xpf.Docking.DocumentPanel)((DevExpress.Xpf.Docking.LayoutGroup)MDIContainer).SelectedItem).Content.ToString() == "FenraTo.ClientMaster.GroupingDetails")
                 {
                     te2.AddClick(this.CurrCRUDState.ToString(), this.ClientInformationContext.Branchcode);
                 }
-                else if (((DevExpress.Xpf.Docking.DocumentPanel)((DevExpress.Xpf.Docking.LayoutGroup)MDIContainer).SelectedItem).Content.ToString() == "LDMain.ClientMaster.RemisserDetails1")
+                else if (((DevExpress.Xpf.Docking.DocumentPanel)((DevExpress.Xpf.Docking.LayoutGroup)MDIContainer).SelectedItem).Content.ToString() == "FenraTo.ClientMaster.RemisserDetails1")
                 {
                     te2.AddClick(this.CurrCRUDState.ToString(), this.ClientInformationContext.Branchcode);
                 }
-                else if (((DevExpress.Xpf.Docking.DocumentPanel)((DevExpress.Xpf.Docking.LayoutGroup)MDIContainer).SelectedItem).Content.ToString() == "LDMain.ClientMaster.MinorDetails")
+                else if (((DevExpress.Xpf.Docking.DocumentPanel)((DevExpress.Xpf.Docking.LayoutGroup)MDIContainer).SelectedItem).Content.ToString() == "FenraTo.ClientMaster.MinorDetails")
                 {
                     te2.AddClick(this.CurrCRUDState.ToString(), this.ClientInformationContext);
                 }

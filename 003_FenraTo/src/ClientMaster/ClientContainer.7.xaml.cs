@@ -1,5 +1,3 @@
-using LDAddon.WpfControlLibrary.DockAndOptions;
-using LDLogger;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -10,16 +8,10 @@ using System.Windows.Media.Animation;
 using Model;
 using DevExpress.Xpf;
 using DevExpress.XtraPrinting;
-using LDAddon.HelperMsgBox;
 using DevExpress.Xpf.Editors;
 using DevExpress.XtraReports.UI;
-using SolvoRa.Report;
 using System.Data;
-using LDAddon;
-using LD.Helper;
 using DevExpress.XtraReports.UserDesigner;
-using FenraTo.ClientMaster.Model;
-using FenraTo.BusinessLogic;
 
 namespace FenraTo.ClientMaster
 {

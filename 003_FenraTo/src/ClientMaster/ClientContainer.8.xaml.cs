@@ -1,24 +1,13 @@
 #region Using Directives
 using System;
 using AppControls;
-using Crm;
 using DevExpress.Data;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
 using TalteTra;
-using LD.Model.Client_Master;
-using FenraTo.ClientMaster;
-using LDMain.Client_Master;
-using LDMain.KRATrans;
-using LDMain.KRAVeri;
-using LDMain.Nominee;
-using LDMain.OtherDetails;
-using LDMain.RemissierDetail;
-using LDMain.SegmentDetails;
-using LDMain.SummaryClientMaster;
 using Model;
-using LD.Model;
+using FenraTo.ClientMaster;
 using System.Windows;
 #endregion
 

@@ -1,7 +1,4 @@
-using LDAddon.bll;
 using System;
-using MasterDetails.DatabaseInfo;
-using MasterDetails;
 using System.Windows;
 using System.Windows.Controls;
 using AppControls;
@@ -11,7 +8,6 @@ using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Printing;
 using System.Windows.Input;
 using DevExpress.Xpf.Editors;
-using PasswordEncrypterDecrypter;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Bars;

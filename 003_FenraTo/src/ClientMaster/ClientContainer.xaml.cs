@@ -2,14 +2,13 @@ using AppControls;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;
-using LD.Model.LDMModel;
+using Model;
 using FenraTo.ClientMaster.Helper;
 using System.Collections.Generic;
 using FenraTo.MasterProxy;
 using System.ServiceModel;
 using System.Windows;
 using System;
-using Model;
 using TalteTra;
 using System.ComponentModel;
 
@@ -170,7 +169,7 @@ namespace FenraTo.ClientMaster
 
             // Compares the content's type name so only the main ClientInformation panel refuses to
             // close; other detail panels can still be closed.
-            if (content.ToString() == "LDMain.ClientMaster.ClientInformation")
+            if (content.ToString() == "FenraTo.ClientMaster.ClientInformation")
                 e.Cancel = true;
             // Runs for every closing panel, including the one whose close was just cancelled.
             content.DisposeAll = false;

@@ -3,7 +3,6 @@ using FenraTo.ClientMaster.Helper;
 using FenraTo.MasterProxy;
 using Microsoft.VisualBasic;
 using Model;
-using Model.Global;
 using System;
 using System.Collections.Generic;
 using System.Windows;

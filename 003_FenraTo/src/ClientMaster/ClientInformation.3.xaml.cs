@@ -7,7 +7,6 @@ using System.Windows.Input;
 using Model;
 using AppControls;
 using FenraTo.MasterProxy;
-using AppControls.CliComPool;
 
 namespace FenraTo.ClientMaster
 {

@@ -1,8 +1,5 @@
 using AppControls;
-using TalteTra.Model;
-using TalteTra.Services;
-using SolvoRa.Model.ClientMaster;
-using SolvoRa.Model.Dashboard;
+using Model;
 using System.Windows.Controls;
 
 namespace FenraTo.ClientMaster

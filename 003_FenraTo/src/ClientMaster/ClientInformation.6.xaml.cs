@@ -11,14 +11,11 @@ using System.Windows.Ink;
 using System.Windows.Controls.Primitives;
 
 using System.ServiceModel;
-using LDMain.MainResources;
 
 using DevExpress.Xpf.Grid;
 
-using AddonGlblResources;
 
 using Model;
-using LDMain.Helpers;
 
 using DevExpress.Printing.Core.Native;
 using DevExpress.Xpf.Printing;

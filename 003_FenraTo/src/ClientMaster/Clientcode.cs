@@ -2,7 +2,7 @@ using System;
 using System.Windows;
 using System.Windows.Controls;
 using AppControls;
-using LD.Model;
+using Model;
 using FenraTo;
 using DevExpress.Xpf.Grid;
 

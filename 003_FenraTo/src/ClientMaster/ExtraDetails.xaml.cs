@@ -2,7 +2,7 @@ using System;
 using System.Windows;
 using System.Collections.Generic;
 using AppControls;
-using LD.Model;
+using Model;
 using FenraTo.ClientMaster.Helper;
 using FenraTo.MasterProxy;
 using System.ServiceModel;

@@ -25,7 +25,6 @@ using FenraTo.ClientMaster.Helper;
 using System.Runtime.Serialization;
 using System.ServiceModel;
 using TalteTra;
-using FenraTo.CommonProxy;
 using Model;
 
 namespace FenraTo.ClientMaster

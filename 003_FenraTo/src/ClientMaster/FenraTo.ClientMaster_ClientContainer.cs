@@ -19,13 +19,13 @@ namespace FenraTo.ClientMaster
             // The comparison is exact, so a renamed or moved screen class falls through to the
             // client reset branch.
             dynamic cc = splitcontainer.Content;
-            if (cc.ToString() != "LDMain.Master.BrokerageMaster.NormalBrokerage"
-                && cc.ToString() != "LDMain.Master.BrokerageMaster.DeliveryBrokerage"
-                && cc.ToString() != "LDMain.Master.ExtraChargesMaster.GlobalCharges"
-                && cc.ToString() != "LDMain.Master.BrokerageMaster.TurnOverBrokerage"
-                && cc.ToString() != "LDMain.Master.BrokerageMaster.CarryForwardBrokerage"
-                && cc.ToString() != "LDMain.Master.SetupAccounts"
-                && cc.ToString() != "LDMain.MISReports.ClientBrokerageSlabDetail")
+            if (cc.ToString() != "FenraTo.Master.BrokerageMaster.NormalBrokerage"
+                && cc.ToString() != "FenraTo.Master.BrokerageMaster.DeliveryBrokerage"
+                && cc.ToString() != "FenraTo.Master.ExtraChargesMaster.GlobalCharges"
+                && cc.ToString() != "FenraTo.Master.BrokerageMaster.TurnOverBrokerage"
+                && cc.ToString() != "FenraTo.Master.BrokerageMaster.CarryForwardBrokerage"
+                && cc.ToString() != "FenraTo.Master.SetupAccounts"
+                && cc.ToString() != "FenraTo.MISReports.ClientBrokerageSlabDetail")
             {
                 ((DevExpress.Xpf.Docking.LayoutGroup)MDIContainer).SelectedTabIndex = 0;
                 // Raised before the fields are cleared, so the handlers that fire while clearing

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using LD.Framework;
 using TalteTra;
 using System.Windows;
 using FenraTo.ClientMaster.Helper;

@@ -6,7 +6,6 @@ using FenraTo.MasterProxy;
 using System.ServiceModel;
 using AppControls;
 using Model;
-using SolvoRa.DataSets;
 
 namespace FenraTo.ClientMaster
 {

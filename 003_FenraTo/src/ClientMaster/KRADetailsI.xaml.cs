@@ -8,7 +8,6 @@ using FenraTo.MasterProxy;
 using FenraTo.ClientMaster.Helper;
 using Model;
 using System.Runtime.Serialization;
-using LD.Functions;
 
 namespace FenraTo.ClientMaster
 {

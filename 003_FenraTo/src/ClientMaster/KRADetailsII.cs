@@ -25,8 +25,6 @@ using AppControls;
 using DevExpress.Utils;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.LayoutControl;
-using SolvoRa.Clientmaster.Services;
-using AddonBL;
 
 namespace FenraTo.ClientMaster
 {

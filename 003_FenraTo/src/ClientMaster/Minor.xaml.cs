@@ -5,7 +5,6 @@ using System.Windows;
 using System.Windows.Controls;
 using AppControls;
 using Model;
-using FenraTo.BusinessDelegate;
 
 
 namespace FenraTo.ClientMaster

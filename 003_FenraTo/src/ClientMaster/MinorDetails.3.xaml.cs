@@ -2,8 +2,6 @@ using System;
 using System.Windows;
 using System.Windows.Controls;
 using AppControls;
-using WELVAVEX;
-using LDAddon.bll;
 using DevExpress.Xpf.Editors.Validation.Native;
 
 namespace FenraTo.ClientMaster

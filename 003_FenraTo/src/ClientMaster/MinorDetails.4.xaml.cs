@@ -1,6 +1,5 @@
 namespace FenraTo.ClientMaster
 {
-    using ClientWCFService;
     using System;
     using System.Windows;
     using System.Windows.Controls;
@@ -9,12 +8,10 @@ namespace FenraTo.ClientMaster
     using System.Xml.Serialization;
     using System.Data.SqlClient;
     using AppControls;
-    using Utility;
     using DevExpress.Xpf.Grid;
     using DevExpress.Xpf.LayoutControl;
     using FenraTo.MasterProxy;
     using DevExpress.Xpf.Core;
-    using FenraTo.Helper;
     using DevExpress.Xpf.Editors;
     using DevExpress.Xpf.Editors.Validation;
     using DevExpress.Xpf.Printing;

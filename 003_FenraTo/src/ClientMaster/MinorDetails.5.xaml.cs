@@ -1,5 +1,4 @@
 using AppControls;
-using AldeRia;
 using System.Windows;
 using System.Windows.Controls;
 

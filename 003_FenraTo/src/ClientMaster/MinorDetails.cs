@@ -3,7 +3,6 @@ using System.Windows;
 using DevExpress.Xpf.Editors;
 using DevExpress.XtraPrinting;
 using AppControls;
-using AppControls.UserControl;
 using Model;
 using System.Collections.Generic;
 using DevExpress.Xpf.Grid;

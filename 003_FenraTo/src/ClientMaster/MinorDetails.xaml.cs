@@ -12,7 +12,6 @@ using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Office.Commands;
 using DevExpress.Office.Utils;
-using Helpers;
 using AppControls;
 using System.Windows.Markup;
 using DevExpress.Xpf.LayoutControl;

@@ -6,7 +6,7 @@ using System.ServiceModel;
 using System.Windows;
 using System.Windows.Controls;
 using FenraTo.ClientMaster.Helper;
-using LD.Model;
+using Model;
 using AppControls;
 using DevExpress.Xpf.Grid;
 

@@ -101,7 +101,7 @@ namespace FenraTo.ClientMaster
                     // Saving goes through Serialization.Client while getObject reads through
                     // ServerSerialization.Client, so both must agree on the byte format for a
                     // saved template to load.
-                    byte[] result = FenraTo.ClientMaster.Serialization.Client.Serialize(itemDic.Value);
+                    byte[] result = Serialization.Client.Serialize(itemDic.Value);
                     isolatedStream.Write(result, 0, result.Length);
                 }
             }
@@ -115,7 +115,7 @@ namespace FenraTo.ClientMaster
             byte[] mResult = null;
             try
             {
-                mResult = FenraTo.ClientMaster.Serialization.Client.Serialize(mData);
+                mResult = Serialization.Client.Serialize(mData);
             }
             catch(Exception ex)
             {

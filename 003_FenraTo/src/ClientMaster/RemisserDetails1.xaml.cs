@@ -1,11 +1,7 @@
 using AppControls;
 using DevExpress.Xpf.Editors.Validation.Native;
 using DevExpress.Xpf.Grid;
-using SolvoRa.Helper;
 using FenraTo;
-using FenraTo.AlternateSolutionReference;
-using FenraTo.CommonAppControl;
-using FenraTo.LoginMaster;
 using FenraTo.MasterProxy;
 using Model;
 using System;

@@ -7,10 +7,8 @@ using System.Windows.Threading;
 
 using Model;
 using FenraTo;
-using FenraTo.Helpers;
 using FenraTo.MasterProxy;
 using FenraTo.ClientMaster.Helper;
-using FenraTo.EvnoNia;
 
 
 using AppControls;
@@ -319,7 +317,7 @@ namespace FenraTo.ClientMaster
                         RemiExchZoom(this, new EventArgs());
                 }
             }
-            catch (Exception ex) { EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
+            catch (Exception ex) { FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
         }
 
         private void grvwSubbrok_CellValueChanged(object sender, CellValueChangedEventArgs e)

@@ -10,7 +10,6 @@ using DevExpress.Xpf.Grid.LookUp;
 using System.Windows.Media.Animation;
 using Model;
 using AppControls;
-using LDGlobals.Utility;
 
 namespace FenraTo.ClientMaster
 {

@@ -1,9 +1,7 @@
 #region Assembly
-using Appcontrols;
 using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid.LookUp;
-using AldeRia.bll;
 using FenraTo.ClientMaster.Helper;
 using FenraTo.MasterProxy;
 using Model;

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Controls;
-using SolvoRa.Report;
 using FenraTo.ClientMaster.Helper;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;

@@ -10,7 +10,6 @@ using System.ServiceModel;
 using System.Linq;
 using DevExpress.Xpf.Core;
 using DevExpress.Utils;
-using AldeRia.bll;
 using System.Reflection;
 using FenraTo.MasterProxy;
 using DevExpress.Xpf.Grid.LookUp;
@@ -885,7 +884,7 @@ namespace FenraTo.ClientMasterInst
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -906,7 +905,7 @@ namespace FenraTo.ClientMasterInst
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void grvwExtraLevies_RowDoubleclick(object sender, RowDoubleClickEventArgs e)
@@ -924,7 +923,7 @@ namespace FenraTo.ClientMasterInst
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -941,7 +940,7 @@ namespace FenraTo.ClientMasterInst
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

@@ -1,10 +1,7 @@
 using AppControls;
 using DevExpress.Xpf.Core;
-using TalteTra.CommonHelpers;
-using LDAddon.bll;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
-using LDMain.UiHelper.ComboBoxHelper;
 using Model;
 using System;
 using System.Collections.Generic;

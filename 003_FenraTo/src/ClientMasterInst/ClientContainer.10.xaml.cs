@@ -1,7 +1,6 @@
 using AppControls;
 using DevExpress.Xpf.Core;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo.ClientMaster;
 using FenraTo.ClientMaster.Helper;
 using System;
@@ -10,15 +9,10 @@ using System.Windows.Controls;
 using FenraTo.MasterProxy;
 using Model;
 using FenraTo.LDErrorWriter;
-using LDMain.BackgroundWorkerMain;
-using LDMain.BackgroundWorkerProxy;
 using DevExpress.Xpf.Editors;
 using FenraTo.CustomControl;
 using System.IO.IsolatedStorage;
-using LD.ClientBOFO.Resources;
 using System.Windows.Automation.Peers;
-using LDAddon.bll.Corp;
-using LDMain.ClientBOFO.MasterProxyCM;
 
 
 namespace FenraTo.ClientMasterInst
@@ -235,7 +229,7 @@ namespace FenraTo.ClientMasterInst
                             // while any other page must expose an IsReadOnly method, or the call
                             // throws and lands in the catch.
                             dynamic content = panel.Content;
-                            if (content.ToString() == "LDMain.ClientMasterInst.ClientInformation")
+                            if (content.ToString() == "FenraTo.ClientMasterInst.ClientInformation")
                                 ClientInformationContext.IsReadOnly = true;
                             else
                                 content.IsReadOnly();
@@ -250,7 +244,7 @@ namespace FenraTo.ClientMasterInst
                             MDIContainer.SelectedTabIndex = 0;
                             var panel = MDIContainer.SelectedItem as DevExpress.Xpf.Docking.DocumentPanel;
                             dynamic content = panel.Content;
-                            if (content.ToString() == "LDMain.ClientMasterInst.ClientInformation")
+                            if (content.ToString() == "FenraTo.ClientMasterInst.ClientInformation")
                                 ClientInformationContext.IsReadOnly = true;
                             else
                                 content.IsReadOnly();

@@ -8,7 +8,6 @@ using System.Windows;
 using AppControls;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
-using FenraTo.Helper;
 using Model;
 using DevExpress.Xpf.Printing;
 

@@ -21,7 +21,7 @@ namespace FenraTo.ClientMasterInst
                 // Matches on the content's ToString() text, which is the full type name unless
                 // that type overrides ToString; a renamed or moved screen class stops triggering
                 // the reload.
-                if (Control.ToString() == "LDMain.Master.BrokerageMaster.NormalBrokerage" || Control.ToString() == "LDMain.Master.BrokerageMaster.DeliveryBrokerage" || Control.ToString() == "LDMain.Master.ExtraChargesMaster.GlobalCharges" || Control.ToString() == "LDMain.Master.BrokerageMaster.TurnOverBrokerage" || Control.ToString() == "LDMain.Master.BrokerageMaster.CarryForwardBrokerage" || Control.ToString() == "LDMain.Master.SetupAccounts" || Control.ToString() == "LDMain.MISReports.ClientBrokerageSlabDetail")
+                if (Control.ToString() == "FenraTo.Master.BrokerageMaster.NormalBrokerage" || Control.ToString() == "FenraTo.Master.BrokerageMaster.DeliveryBrokerage" || Control.ToString() == "FenraTo.Master.ExtraChargesMaster.GlobalCharges" || Control.ToString() == "FenraTo.Master.BrokerageMaster.TurnOverBrokerage" || Control.ToString() == "FenraTo.Master.BrokerageMaster.CarryForwardBrokerage" || Control.ToString() == "FenraTo.Master.SetupAccounts" || Control.ToString() == "FenraTo.MISReports.ClientBrokerageSlabDetail")
                 {
                     // Reloads the current client record so the newly shown tab displays fresh
                     // data.

@@ -18,19 +18,12 @@ using DevExpress.Xpf.Editors.Settings;
 
 using AppControls;
 
-using FenraTo.Helpers;
-using FenraTo.Messaging;
-using FenraTo.ClientMaster.Serialization;
+using Serialization;
 using FenraTo.ClientMaster.Helper;
 using MasterProxy = FenraTo.MasterProxy;
 
 using Model;
-using FenraTo.Helpers.Common;
-using FenraTo.CrashApplication;
 using System.Net.NetworkInformation;
-using LDKRA;
-using FenraTo.Customer;
-using FenraTo.Request;
 using DevExpress.Export;
 using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Core.ConditionalFormatting;
@@ -39,7 +32,6 @@ using System.Media;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Core.Internal;
 
-using FenraTo.ClientMaster.KRADetailsUpload;
 using System.Net.Mail;
 using System.Windows.Threading;
 using System.Net.Sockets;

@@ -1,4 +1,3 @@
-using SolvoRa.Report;
 using FenraTo.ClientMaster;
 using FenraTo.ClientMaster.Helper;
 using FenraTo.MasterProxy;

@@ -5,7 +5,6 @@ using System.Runtime.Serialization;
 using System.Windows;
 using System.Windows.Controls;
 using DevExpress.Xpf.Editors;
-using LDAddon.bll;
 using FenraTo.ClientMaster.Helper;
 using AppControls;
 using DevExpress.Xpf.Grid.LookUp;

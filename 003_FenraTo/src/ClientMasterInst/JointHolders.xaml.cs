@@ -5,8 +5,6 @@ using System.Windows;
 using System.Windows.Controls;
 using AppControls;
 using DevExpress.Xpf.Grid;
-using TalteTra.Proxy;
-using FenraTo.ClientMasterInst.Helper;
 using FenraTo.MasterProxy;
 using TalteTra;
 using Model;

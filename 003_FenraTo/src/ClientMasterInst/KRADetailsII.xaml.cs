@@ -1,5 +1,5 @@
 using AppControls;
-using WELVAVEX.Model;
+using Model;
 using FenraTo.MasterProxy;
 using System;
 using System.Collections.Generic;

@@ -9,9 +9,7 @@ using System.Windows.Media.Animation;
 using FenraTo.MasterProxy;
 using Model;
 using TalteTra;
-using AldeRia.DataModel;
 using System.ServiceModel;
-using AldeRia;
 using FenraTo.ClientMaster.Helper;  
 #endregion
 

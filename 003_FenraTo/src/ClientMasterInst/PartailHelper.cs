@@ -1,6 +1,6 @@
 namespace FenraTo.ClientMasterInst
 {
-    using FenraTo.ClientMaster.Serialization;
+    using Serialization;
     using ServerSerialization;
     using System;
     using System.Collections.Generic;
@@ -118,7 +118,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     // Serialized with the ClientMaster serializer while getObject reads with the
                     // ServerSerialization one; both must agree on format for a round trip.
-                    byte[] mData = FenraTo.ClientMaster.Serialization.Client.Serialize(selectedTemplate.Value);
+                    byte[] mData = Serialization.Client.Serialize(selectedTemplate.Value);
                     stream.Write(mData, 0, mData.Length);
                 }
             }
@@ -133,7 +133,7 @@ namespace FenraTo.ClientMasterInst
             byte[] mSendDataByte = null;
             try
             {
-                mSendDataByte = FenraTo.ClientMaster.Serialization.Client.Serialize(mData);
+                mSendDataByte = Serialization.Client.Serialize(mData);
             }
             catch (Exception)
             {

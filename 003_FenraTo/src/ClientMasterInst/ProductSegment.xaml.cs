@@ -12,7 +12,6 @@ using Model;
 using AppControls;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors.Settings;
-using Helpers;
 
 namespace FenraTo.ClientMasterInst
 {

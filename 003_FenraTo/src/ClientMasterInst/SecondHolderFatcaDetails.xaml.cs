@@ -11,12 +11,10 @@ using System.Linq.Expressions;
 using System.ServiceModel;
 using System.Runtime.Serialization;
 using Model;
-using TelerikClient.BLL;
 using FenraTo.MasterProxy;
 using FenraTo.ClientMaster.Helper;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
-using Model.MasterData;
 using AppControls;
 
 namespace FenraTo.ClientMasterInst
