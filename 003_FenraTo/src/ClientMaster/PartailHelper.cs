@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using AppControls;
-using static AppControls.MiviVik;
 using System.IO.IsolatedStorage;
 using System.Windows;
 using System.IO;
