@@ -58,7 +58,7 @@ namespace FenraTo.ClientMaster
                         // Inserted Successfully". CurrCRUDState must hold exactly one of the three
                         // words tested below for the matching branch to run.
                         var r = MessageHelper.Show(string.Format("Record " + CurrCRUDState + " Successfully"));
-                        if (r == AppControls.ErrorWindow.Result.OK)
+                        if (r == AppControls.ErrorWindow.Result.Ok)
                         {
                             seClientBOID.IsReadOnly = false;
                             seTerminalBOID.IsReadOnly = false;

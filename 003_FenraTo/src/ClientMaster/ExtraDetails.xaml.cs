@@ -365,7 +365,7 @@ namespace FenraTo.ClientMaster
                             // The display text goes through year4Dig before it is parsed with the
                             // fixed four-digit "dd/MM/yyyy" pattern in en-GB culture. ParseExact
                             // throws if the text does not match.
-                            startDate = DateTime.ParseExact(dtpoadatefunds.DisplayText.year4Dig(), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                            startDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtpoadatefunds.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                             // The "today" used here is the company system date
                             // (CurrentCompany.sysDate), not the machine clock. It must be held as
                             // "dd/MM/yyyy".
@@ -403,7 +403,7 @@ namespace FenraTo.ClientMaster
                         // context holds the date as it was entered.
                         if (ExtraDetailContext.Dpoadatesecs != null || !string.IsNullOrWhiteSpace(dtpoadatesec.DisplayText))
                         {
-                            startDate = DateTime.ParseExact(dtpoadatesec.DisplayText.year4Dig(), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                            startDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtpoadatesec.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                             ExtraDetailContext.Dpoadatesecs = startDate;
                         }
                     }
@@ -424,7 +424,7 @@ namespace FenraTo.ClientMaster
                         // shows a message but is not cleared.
                         if (dtAgreementDate != null)
                         {
-                            System.DateTime startDate = DateTime.ParseExact(dtAgreementDate.DisplayText.year4Dig(), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                            System.DateTime startDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtAgreementDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                             System.DateTime currentDate = DateTime.ParseExact(CurrentCompany.sysDate, "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                             if ((currentDate - startDate).Days < 0)
                             {
@@ -469,8 +469,8 @@ namespace FenraTo.ClientMaster
                         // clears it.
                         if (dtClosureDate != null && !_CheckDateFlag)
                         {
-                            System.DateTime closureDate = DateTime.ParseExact(dtClosureDate.DisplayText.year4Dig(), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
-                            System.DateTime agreementDate = DateTime.ParseExact(dtAgreementDate.DisplayText.year4Dig(), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                            System.DateTime closureDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtClosureDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                            System.DateTime agreementDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtAgreementDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
 
                             // A positive day count means the agreement date falls after the
                             // closure date. For example, an agreement 3 days after the closure
@@ -501,8 +501,8 @@ namespace FenraTo.ClientMaster
                         // passed therefore also turns this check off.
                         if (dtReactivationDate != null && !_CheckDateFlag)
                         {
-                            System.DateTime reactiveationDate = DateTime.ParseExact(dtReactivationDate.DisplayText.year4Dig(), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
-                            System.DateTime agreementDate = DateTime.ParseExact(dtAgreementDate.DisplayText.year4Dig(), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                            System.DateTime reactiveationDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtReactivationDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                            System.DateTime agreementDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtAgreementDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
 
                             if ((agreementDate - reactiveationDate).Days > 0)
                             {

@@ -154,7 +154,7 @@ namespace FenraTo.ClientMaster
                     // The display text goes through year4Dig before parsing, and the parse only
                     // accepts a day/month/four-digit-year form under en-GB; any other text throws
                     // FormatException out of this handler.
-                    DateTime dtText = DateTime.ParseExact(dtdob.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    DateTime dtText = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtdob.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                     if (dtText <= DateTime.Today)
                     {
                         // 6575 days is 18 × 365, so a nominee counts as a minor when fewer than
@@ -193,7 +193,7 @@ namespace FenraTo.ClientMaster
             {
                 if (dtdob2.DisplayText != null && !string.IsNullOrWhiteSpace(dtdob2.DisplayText))
                 {
-                    DateTime dtText = DateTime.ParseExact(dtdob2.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    DateTime dtText = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtdob2.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                     if (dtText <= DateTime.Today)
                     {
                         if (DateAndTime.DateDiff(DateInterval.Day, dtText, DateTime.Today) < 6575)
@@ -222,7 +222,7 @@ namespace FenraTo.ClientMaster
             {
                 if (dtdob3.DisplayText != null && !string.IsNullOrWhiteSpace(dtdob3.DisplayText))
                 {
-                    DateTime dtText = DateTime.ParseExact(dtdob3.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    DateTime dtText = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtdob3.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                     if (dtText <= DateTime.Today)
                     {
                         if (DateAndTime.DateDiff(DateInterval.Day, dtText, DateTime.Today) < 6575)

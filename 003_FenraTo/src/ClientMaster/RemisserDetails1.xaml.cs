@@ -497,9 +497,9 @@ namespace FenraTo.ClientMaster
         /// </summary>
         private void ctxtsubcode1_EditValueChanged(object sender, DevExpress.Xpf.Editors.EditValueChangedEventArgs e)
         {
-            if (this.UserAction.CrudState != null)
+            if (UserAction.CrudState != null)
             {
-                if (this.UserAction.CrudState.ToString() == "Inserted" | this.UserAction.CrudState.ToString() == "Updated")
+                if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
                     // A blank code is ignored here, so clearing the box does not relock or zero
                     // the rates through this path.
@@ -538,9 +538,9 @@ namespace FenraTo.ClientMaster
 
         private void ctxtsubcode2_EditValueChanged(object sender, DevExpress.Xpf.Editors.EditValueChangedEventArgs e)
         {
-            if (this.UserAction.CrudState != null)
+            if (UserAction.CrudState != null)
             {
-                if (this.UserAction.CrudState.ToString() == "Inserted" | this.UserAction.CrudState.ToString() == "Updated")
+                if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
                     if (!string.IsNullOrWhiteSpace(this.ctxtsubcode2.Text))
                     {
@@ -569,9 +569,9 @@ namespace FenraTo.ClientMaster
         }
         private void ctxtsubcode3_EditValueChanged(object sender, DevExpress.Xpf.Editors.EditValueChangedEventArgs e)
         {
-            if (this.UserAction.CrudState != null)
+            if (UserAction.CrudState != null)
             {
-                if (this.UserAction.CrudState.ToString() == "Inserted" | this.UserAction.CrudState.ToString() == "Updated")
+                if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
                     if (!string.IsNullOrWhiteSpace(this.ctxtsubcode3.Text))
                     {
@@ -600,9 +600,9 @@ namespace FenraTo.ClientMaster
         }
         private void ctxtsubcode4_EditValueChanged(object sender, DevExpress.Xpf.Editors.EditValueChangedEventArgs e)
         {
-            if (this.UserAction.CrudState != null)
+            if (UserAction.CrudState != null)
             {
-                if (this.UserAction.CrudState.ToString() == "Inserted" | this.UserAction.CrudState.ToString() == "Updated")
+                if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
                     if (!string.IsNullOrWhiteSpace(this.ctxtsubcode4.Text))
                     {

@@ -233,7 +233,7 @@ namespace FenraTo.ClientMaster
                     }
                     // Editing is enabled again only when the screen is in update mode. Otherwise
                     // getRecord's read-only state remains.
-                    if (this.UserAction.CrudState == "Updated")
+                    if (UserAction.CrudState == "Updated")
                     {
                         grvwRemiExch.AllowEditing = true;
                         grvwSubbrok.AllowEditing = true;

@@ -239,8 +239,8 @@ namespace FenraTo.ClientMaster
                             // OK copies the value down to every later row. The Yes and No branches
                             // only remember the value and put the editor back on the Send SMS
                             // column.
-                            ErrorWindow.Result result = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.BTN_OKCancel);
-                            if (result == ErrorWindow.Result.OK)
+                            ErrorWindow.Result result = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.OkCancel);
+                            if (result == ErrorWindow.Result.Ok)
                             {
                                 _CancelFlag = true;
                                 lcpreviousvalue = e.Value.ToString();

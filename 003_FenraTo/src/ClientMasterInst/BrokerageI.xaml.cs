@@ -345,7 +345,7 @@ namespace FenraTo.ClientMasterInst
 
         /// <summary>
         /// When a delivery code is edited, the user is asked whether to copy it to all rows. Yes
-        /// (Result.OK) writes the new code into the edited row and every visible row below it. Rows
+        /// (Result.Yes) writes the new code into the edited row and every visible row below it. Rows
         /// above the edited row are not changed.
         /// </summary>
         private void grVwDelivery_CellValueChanging(object sender, CellValueChangedEventArgs e)
@@ -358,7 +358,7 @@ namespace FenraTo.ClientMasterInst
                 if (_CancelDelivery == false)
                 {
                     var result = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                    if (result == AppControls.ErrorWindow.Result.OK)
+                    if (result == AppControls.ErrorWindow.Result.Yes)
                     {
                         int rowHandle = e.RowHandle;
                         // VisibleRowCount limits the copy to rows the view shows. For example,
@@ -385,7 +385,7 @@ namespace FenraTo.ClientMasterInst
                 if (_CancelJobbing == false)
                 {
                     var result = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                    if (result == AppControls.ErrorWindow.Result.OK)
+                    if (result == AppControls.ErrorWindow.Result.Yes)
                     {
                         int rowHandle = e.RowHandle;
                         for (int i = rowHandle; i <= grdJobbing.VisibleRowCount - 1; i++)
@@ -410,7 +410,7 @@ namespace FenraTo.ClientMasterInst
                 if (_CancelTurn == false)
                 {
                     var result = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                    if (result == AppControls.ErrorWindow.Result.OK)
+                    if (result == AppControls.ErrorWindow.Result.Yes)
                     {
                         int rowHandle = e.RowHandle;
                         for (int i = rowHandle; i <= grdTurnover.VisibleRowCount - 1; i++)
@@ -434,7 +434,7 @@ namespace FenraTo.ClientMasterInst
                 if (_CancelFlag == false)
                 {
                     var result = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                    if (result == AppControls.ErrorWindow.Result.OK)
+                    if (result == AppControls.ErrorWindow.Result.Yes)
                     {
                         int rowHandle = e.RowHandle;
                         for (int i = rowHandle; i <= grdExtraLevies.VisibleRowCount - 1; i++)
@@ -784,7 +784,7 @@ namespace FenraTo.ClientMasterInst
 
                 // In update mode the code lookups are loaded after the rows, so the lookup columns
                 // can show and edit the stored codes.
-                if (this.UserAction.CrudState == "Updated")
+                if (UserAction.CrudState == "Updated")
                 {
                     grdJobbing.Columns[2].AllowEditing = DefaultBoolean.True;
                     grdDelivery.Columns[2].AllowEditing = DefaultBoolean.True;

@@ -181,7 +181,7 @@ namespace FenraTo.ClientMasterInst
                 if (_CancelBadla == false)
                 {
                     var res = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                    if (res == AppControls.ErrorWindow.Result.btnOK)
+                    if (res == AppControls.ErrorWindow.Result.Yes)
                     {
                         // "Mark to all" copies the new code from the edited row down to the last
                         // visible row. Rows above the edited one keep their codes.
@@ -191,7 +191,7 @@ namespace FenraTo.ClientMasterInst
                             grdCarryForward.SetCellValue(lnListVal, "Cbadlabrokcode", e.Value.ToString());
                         }
                     }
-                    else if (res == AppControls.ErrorWindow.Result.btnCancel)
+                    else if (res == AppControls.ErrorWindow.Result.Cancel)
                     {
                         _CancelBadla = true;
                     }
@@ -206,7 +206,7 @@ namespace FenraTo.ClientMasterInst
                 if (_CancelTurn == false)
                 {
                     var res = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                    if (res == AppControls.ErrorWindow.Result.btnOK)
+                    if (res == AppControls.ErrorWindow.Result.Yes)
                     {
                         int lnRowcnt = e.RowHandle;
                         for (int lnListVal = lnRowcnt; lnListVal <= grdTurnover.VisibleRowCount - 1; lnListVal++)
@@ -214,7 +214,7 @@ namespace FenraTo.ClientMasterInst
                             grdTurnover.SetCellValue(lnListVal, "Cturnbrokcode", e.Value.ToString());
                         }
                     }
-                    else if (res == AppControls.ErrorWindow.Result.btnCancel)
+                    else if (res == AppControls.ErrorWindow.Result.Cancel)
                     {
                         _CancelTurn = true;
                     }

@@ -182,7 +182,7 @@ namespace FenraTo.ClientMasterInst
         public void getRecord(int RecordNo, string Clientcode)
         {
             // if Central Kyc is not opened than ISloading will be true
-            if (!this._TabContainer.TabActive)
+            if (!_TabContainer.TabActive)
                 IsLoading = true;
             // Fetches the stored Central KYC row for the client. The result is applied in
             // _MasterProxy_getCentralKycDetailsCompleted, and IsLoading is only raised when this

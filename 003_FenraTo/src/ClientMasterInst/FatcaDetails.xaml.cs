@@ -1,4 +1,4 @@
-using SolvoRa;
+using FenraTo;
 using FenraTo.ClientMaster.Helper;
 using Model;
 using System;

@@ -97,7 +97,7 @@ namespace FenraTo.ClientMasterInst
 
                 // When the tab is not already active, the contexts are recreated if missing. This
                 // gives IsReadOnly below an object to set.
-                if (!this._TabContainer.TabActive)
+                if (!_TabContainer.TabActive)
                 {
                     if (this.DataContext == null)
                         this.DataContext = new MyClass();
@@ -278,7 +278,7 @@ namespace FenraTo.ClientMasterInst
         #region FillRecords
         public void getRecord(int RecordNo, string Clientcode)
         {
-            if (!this._TabContainer.TabActive)
+            if (!_TabContainer.TabActive)
                 base.IsLoading = true;
             this._MasterProxy = ServiceFactory.CreateMasterClient();
             // Shows the loading state only when the tab is not already active. The completion

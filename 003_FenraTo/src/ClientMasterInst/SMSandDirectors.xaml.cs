@@ -232,7 +232,7 @@ namespace FenraTo.ClientMasterInst
                     if (!_CancelFlag)
                     {
                         ErrorWindow.Result response = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                        if (response == ErrorWindow.Result._Yes)
+                        if (response == ErrorWindow.Result.Yes)
                         {
                             int firstVisibleRowHandle =e.RowHandle;
 

@@ -204,7 +204,7 @@ namespace FenraTo.ClientMaster
                     // year4Dig is applied before parsing because ParseExact demands exactly
                     // "dd/MM/yyyy". Display text in any other shape makes ParseExact throw a
                     // FormatException.
-                    passportissuedate = DateTime.ParseExact(dtofpassportissue.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    passportissuedate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtofpassportissue.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 }
             }
             DateTime passportexpirydate = new DateTime();
@@ -212,7 +212,7 @@ namespace FenraTo.ClientMaster
             {
                 if (!string.IsNullOrWhiteSpace(dtofpassportexpiry.DisplayText))
                 {
-                    passportexpirydate = DateTime.ParseExact(dtofpassportexpiry.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    passportexpirydate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtofpassportexpiry.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 }
             }
             // Blank dates stay at default(DateTime), which is 01/01/0001. A blank issue date
@@ -233,7 +233,7 @@ namespace FenraTo.ClientMaster
             {
                 if (!string.IsNullOrWhiteSpace(dtoflicenseissue.DisplayText))
                 {
-                    licenceissuedate = DateTime.ParseExact(dtoflicenseissue.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    licenceissuedate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtoflicenseissue.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 }
             }
             DateTime licenceexpirydate = new DateTime ();
@@ -241,7 +241,7 @@ namespace FenraTo.ClientMaster
             {
                 if (!string.IsNullOrWhiteSpace(dtoflicenseexpiry.DisplayText))
                 {
-                    licenceexpirydate = DateTime.ParseExact(dtoflicenseexpiry.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    licenceexpirydate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtoflicenseexpiry.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 }
             }
             // The same rule applies as for the passport: a negative whole-day difference means the

@@ -6,7 +6,6 @@ using AppControls;
 using FenraTo.MasterProxy;
 using Model;
 using System.Drawing.Printing;
-using System.Printing;
 using DevExpress.Xpf.Grid;
 using Microsoft.Win32;
 using System.Resources;
@@ -14,7 +13,6 @@ using String = System.String;
 using TalteTra;
 using System.Net.Mail;
 using System.Timers;
-using System.Printing.IndexedProperties;
 #endregion
 namespace FenraTo.ClientMaster
 {
