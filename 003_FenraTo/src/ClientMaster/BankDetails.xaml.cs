@@ -1410,7 +1410,7 @@ namespace FenraTo.ClientMaster
                     cbcPayoutStatus.Focus();
             }
         }
-        private void grVWBankDetail_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void grVWBankDetail_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (UserAction.CrudState != null)
             {
@@ -1438,7 +1438,7 @@ namespace FenraTo.ClientMaster
                 }
             }
         }
-        private void grVWDpDetail_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void grVWDpDetail_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (UserAction.CrudState != null)
             {

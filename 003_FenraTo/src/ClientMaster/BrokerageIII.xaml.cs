@@ -551,7 +551,7 @@ namespace FenraTo.ClientMaster
                 grvwExtraLevies = null;
             }
             _contentLoaded = false;
-            _CurrActionControl = _CurrActionControl1 = _CurrCRUDControl = null;
+            _CurrActionControl = null; _CurrActionControl1 = null; _CurrCRUDControl = null;
             this.LayoutRoot = null;
         }
         #endregion

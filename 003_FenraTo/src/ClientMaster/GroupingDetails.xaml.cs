@@ -1032,7 +1032,7 @@ namespace FenraTo.ClientMaster
         /// Enter on the ReferredName column of a valid row adds a new row; Enter on other columns
         /// does nothing here.
         /// </summary>
-        void grVWRefMaster_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        void grVWRefMaster_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (UserAction.CrudState != null)
             {

@@ -1543,7 +1543,7 @@ namespace FenraTo.ClientMasterInst
 
         }
 
-        private void grVWBankDetail_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void grVWBankDetail_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (UserAction.CrudState != null)
             {
@@ -1590,7 +1590,7 @@ namespace FenraTo.ClientMasterInst
             }
         }
 
-        private void grVWDpDetail_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void grVWDpDetail_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (UserAction.CrudState != null)
             {

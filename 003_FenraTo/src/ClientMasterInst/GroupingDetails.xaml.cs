@@ -1265,7 +1265,7 @@ namespace FenraTo.ClientMasterInst
         /// <summary>
         /// Enter is acted on only while inserting or updating, and only on a valid focused row.
         /// </summary>
-        private void grVWRefMaster_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void grVWRefMaster_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
          
             if (UserAction.CrudState != null)
