@@ -14,12 +14,6 @@ namespace FenraTo.ClientMaster
         /// </summary>
         DesktopNavigation _desktopNavigationRef = DesktopNavigation.GetInstance();
 
-        public ClientContainer()
-        {
-            InitializeComponent();
-            _SampleData.Source = Clientcode.ClientID;
-        }
-
         /// <summary>
         /// Remark :  this method for reacord increase Decrase
         /// </summary>
