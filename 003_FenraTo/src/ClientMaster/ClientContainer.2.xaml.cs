@@ -62,7 +62,7 @@ namespace FenraTo.ClientMaster
         {
             // The firm check runs first, so a blocked firm gets the message even when no client
             // code is entered.
-            if ((ExcludeFirm() == true) && (Helper.ClientAddEditChk()))
+            if ((ExcludeFirm() == true) && (FenraTo.Helper.ClientAddEditChk()))
             {
                 MessageHelper.Show("Record Deletion has been disabled at your End.", "Client Deletion");
             }
@@ -117,7 +117,7 @@ namespace FenraTo.ClientMaster
         {
             lytgrpheading.Header = "Client Details - EDIT Mode";
 
-            if ((ExcludeFirm() == true) && (Helper.ClientAddEditChk()))
+            if ((ExcludeFirm() == true) && (FenraTo.Helper.ClientAddEditChk()))
             {
                 MessageHelper.Show("Record Edit has been disabled at your End.", "Client Deletion");
                 return true;
@@ -339,7 +339,7 @@ namespace FenraTo.ClientMaster
         {
             lytgrpheading.Header = "Client Details - ADD Mode";
 
-            if ((ExcludeFirm() == true) && (Helper.ClientAddEditChk()))
+            if ((ExcludeFirm() == true) && (FenraTo.Helper.ClientAddEditChk()))
             {
                 MessageHelper.Show("Record Add has been disabled at your End.", "Client Deletion");
             }

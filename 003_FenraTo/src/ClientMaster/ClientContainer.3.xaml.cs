@@ -199,7 +199,7 @@ namespace FenraTo.ClientMaster
                         // The first ten characters of the date's string form are taken as the date
                         // part and read as dd/MM/yyyy with en-GB rules; Helper.year4Dig is applied
                         // to that text before parsing.
-                        DateTime Guarddob = DateTime.ParseExact(Helper.year4Dig(objMGuardian.Dtguardiandob.ToString().Substring(0, 10)), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                        DateTime Guarddob = DateTime.ParseExact(FenraTo.Helper.year4Dig(objMGuardian.Dtguardiandob.ToString().Substring(0, 10)), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                         // A date of birth after today is skipped here, so only past or current
                         // dates are checked against the age limit.
                         if (Guarddob <= DateTime.Today)

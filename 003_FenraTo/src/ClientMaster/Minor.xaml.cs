@@ -268,7 +268,7 @@ namespace FenraTo.ClientMaster
                     // The displayed text is first passed through Helper.year4Dig and then parsed
                     // strictly as dd/MM/yyyy under en-GB, so the day always comes before the month
                     // whatever the machine culture is.
-                    DateTime result = DateTime.ParseExact(Helper.year4Dig(dtguardiandob.DisplayText), "dd/MM/yyyy",
+                    DateTime result = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtguardiandob.DisplayText), "dd/MM/yyyy",
                                                                    System.Globalization.CultureInfo.CreateSpecificCulture("en-GB"));
                     // A date equal to today passes this check and then fails the 18-year check,
                     // because zero days is below the limit.
@@ -306,7 +306,7 @@ namespace FenraTo.ClientMaster
             {
                 if (dtguardiandob.DisplayText != null && dtguardiandob2.DisplayText != "")
                 {
-                    DateTime result = DateTime.ParseExact(Helper.year4Dig(dtguardiandob2.DisplayText), "dd/MM/yyyy",
+                    DateTime result = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtguardiandob2.DisplayText), "dd/MM/yyyy",
                                                                    System.Globalization.CultureInfo.CreateSpecificCulture("en-GB"));
                     if (result <= DateTime.Today)
                     {
@@ -333,7 +333,7 @@ namespace FenraTo.ClientMaster
             {
                 if (dtguardiandob23.DisplayText != null && dtguardiandob23.DisplayText != "")
                 {
-                    DateTime result = DateTime.ParseExact(Helper.year4Dig(dtguardiandob23.DisplayText), "dd/MM/yyyy",
+                    DateTime result = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtguardiandob23.DisplayText), "dd/MM/yyyy",
                                                                    System.Globalization.CultureInfo.CreateSpecificCulture("en-GB"));
                     if (result <= DateTime.Today)
                     {

@@ -32,7 +32,7 @@ namespace FenraTo.ClientMaster
                             panno = MinorNomineeContext.Cnomineepanno;
                         else
                             panno = ctxtpanno.Text;
-                        if (Helper.Panvalidation(panno))
+                        if (FenraTo.Helper.Panvalidation(panno))
                         {
                             MinorNomineeContext.Cnomineepanno = panno;
                         }
@@ -55,7 +55,7 @@ namespace FenraTo.ClientMaster
                             panno = SecondNominee.C2ndnomineepanno;
                         else
                             panno = ctxtpanno2.Text;
-                        if (Helper.Panvalidation(panno))
+                        if (FenraTo.Helper.Panvalidation(panno))
                         {
                             SecondNominee.C2ndnomineepanno = panno;
                         }
@@ -73,7 +73,7 @@ namespace FenraTo.ClientMaster
                         else
                             panno = ctxtpanno3.Text;
 
-                        if (Helper.Panvalidation(panno))
+                        if (FenraTo.Helper.Panvalidation(panno))
                         {
                             ThirdNominee.C3rdnomineepanno = panno;
                         }
@@ -103,7 +103,7 @@ namespace FenraTo.ClientMaster
                             panno = MinorGuardianContext.Cguardianpanno;
                         else
                             panno = ctxtguardianpan.Text;
-                        if (Helper.Panvalidation(panno))
+                        if (FenraTo.Helper.Panvalidation(panno))
                         {
                             MinorGuardianContext.Cguardianpanno = panno;
                         }
