@@ -12,7 +12,6 @@ using System.Linq;
 using System.Diagnostics;
 using System.Security.Cryptography;
 using System.Windows.Media.Animation;
-using System.ComponentModel.DataAnnotations;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Bars;

@@ -5,7 +5,6 @@ using Model;
 using System;
 using System.Windows;
 using FenraTo.LDErrorWriter;
-using LDHelper = TalteTra.LDHelper;
 using DevExpress.Xpf.Bars;
 using System.ComponentModel;
 using System.Reflection;
