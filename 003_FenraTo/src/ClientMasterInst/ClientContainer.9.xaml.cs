@@ -291,7 +291,7 @@ namespace FenraTo.ClientMasterInst
 					#region BankDpDetails
 
 					// This and the following sections run for placeholder requests too.
-					var _BankDpOtherdeatils = DeCompressor.Execute<List<FenraTo.Model.BankandDpOtherDetailsSC>>(L_LSC_EditList[16].ListItem);
+					var _BankDpOtherdeatils = DeCompressor.Execute<List<Model.BankandDpOtherDetailsSC>>(L_LSC_EditList[16].ListItem);
 					if (_BankDpOtherdeatils != null && _BankDpOtherdeatils.Count > 0)
 						_BankDetails.BankDpDetailContext = _BankDpOtherdeatils[0];
 
@@ -299,14 +299,14 @@ namespace FenraTo.ClientMasterInst
 					#endregion
 
 					#region BillDetails
-					var LSC_BillDetails = DeCompressor.Execute<List<FenraTo.Model.BillDetailsSC>>(L_LSC_EditList[2].ListItem);
+					var LSC_BillDetails = DeCompressor.Execute<List<Model.BillDetailsSC>>(L_LSC_EditList[2].ListItem);
 					if (LSC_BillDetails != null && LSC_BillDetails.Count > 0)
 						_BillDetails.BillDetailsContext = LSC_BillDetails[0];
 
 					#endregion
 
 					#region Read OtherDetails
-					var LSC_OtherDetails = DeCompressor.Execute<List<FenraTo.Model.OtherDetailsSC>>(L_LSC_EditList[0].ListItem);
+					var LSC_OtherDetails = DeCompressor.Execute<List<Model.OtherDetailsSC>>(L_LSC_EditList[0].ListItem);
 					if (LSC_OtherDetails != null && LSC_OtherDetails.Count > 0)
 						_OtherDetails.OtherDetailContext = LSC_OtherDetails[0];
 					#endregion
@@ -315,10 +315,10 @@ namespace FenraTo.ClientMasterInst
 
 					// Remissier lists are assigned as returned, without a null or empty check,
 					// unlike the single-record sections.
-					_RemissierDetails.RemissierDetailContext = DeCompressor.Execute<List<FenraTo.Model.RemissierDetailSC>>(L_LSC_EditList[3].ListItem);
-					_RemissierDetails.RemissierExchDetailContext = DeCompressor.Execute<List<FenraTo.Model.RemissierExchDetailSC>>(L_LSC_EditList[4].ListItem);
+					_RemissierDetails.RemissierDetailContext = DeCompressor.Execute<List<Model.RemissierDetailSC>>(L_LSC_EditList[3].ListItem);
+					_RemissierDetails.RemissierExchDetailContext = DeCompressor.Execute<List<Model.RemissierExchDetailSC>>(L_LSC_EditList[4].ListItem);
 
-					var RemissierDetails1 = DeCompressor.Execute<List<FenraTo.Model.RemissierDetail1SC>>(L_LSC_EditList[5].ListItem);
+					var RemissierDetails1 = DeCompressor.Execute<List<Model.RemissierDetail1SC>>(L_LSC_EditList[5].ListItem);
 					if (RemissierDetails1 != null && RemissierDetails1.Count > 0)
 						_RemissierDetails1.RemissierDetail1Context = RemissierDetails1[0];
 					#endregion
@@ -327,8 +327,8 @@ namespace FenraTo.ClientMasterInst
 
 					// Segment and product activation lists are bound whole; an empty list clears
 					// the grids.
-					_ProductDetails.SegmentDetailContext = DeCompressor.Execute<List<FenraTo.Model.SegmentActivationDetailsSC>>(L_LSC_EditList[6].ListItem);
-					_ProductDetails.ProductDetailContext = DeCompressor.Execute<List<FenraTo.Model.ProductActivationDetailsSC>>(L_LSC_EditList[7].ListItem);
+					_ProductDetails.SegmentDetailContext = DeCompressor.Execute<List<Model.SegmentActivationDetailsSC>>(L_LSC_EditList[6].ListItem);
+					_ProductDetails.ProductDetailContext = DeCompressor.Execute<List<Model.ProductActivationDetailsSC>>(L_LSC_EditList[7].ListItem);
 
 
 					#endregion
@@ -337,9 +337,9 @@ namespace FenraTo.ClientMasterInst
 
 					// Slots 8–10 feed one tab. Each record is applied independently, so a missing
 					// one leaves only its own context unchanged.
-					var ExtraDetails = DeCompressor.Execute<List<FenraTo.Model.ExtraDetailsSC>>(L_LSC_EditList[8].ListItem);
-					var EnableWapService = DeCompressor.Execute<List<FenraTo.Model.WapServiceDetailsSC>>(L_LSC_EditList[9].ListItem);
-					var ClientallowTrade = DeCompressor.Execute<List<FenraTo.Model.ClientAccessPasswordSC>>(L_LSC_EditList[10].ListItem);
+					var ExtraDetails = DeCompressor.Execute<List<Model.ExtraDetailsSC>>(L_LSC_EditList[8].ListItem);
+					var EnableWapService = DeCompressor.Execute<List<Model.WapServiceDetailsSC>>(L_LSC_EditList[9].ListItem);
+					var ClientallowTrade = DeCompressor.Execute<List<Model.ClientAccessPasswordSC>>(L_LSC_EditList[10].ListItem);
 
 
 					if (ExtraDetails != null && ExtraDetails.Count > 0)
@@ -352,7 +352,7 @@ namespace FenraTo.ClientMasterInst
 
 					#region Kradetails
 
-					var kradetails1 = DeCompressor.Execute<List<FenraTo.Model.KraClientDetailsSC>>(L_LSC_EditList[12].ListItem);
+					var kradetails1 = DeCompressor.Execute<List<Model.KraClientDetailsSC>>(L_LSC_EditList[12].ListItem);
 					if (kradetails1 != null && kradetails1.Count > 0)
 						_KRADetails1.KRADetails1Context = kradetails1[0];
 
@@ -362,7 +362,7 @@ namespace FenraTo.ClientMasterInst
 
 					#region KradetailsII
 
-					var kradetails2 = DeCompressor.Execute<List<FenraTo.Model.KraClientDetailsIISC>>(L_LSC_EditList[13].ListItem);
+					var kradetails2 = DeCompressor.Execute<List<Model.KraClientDetailsIISC>>(L_LSC_EditList[13].ListItem);
 					if (kradetails2 != null && kradetails2.Count > 0)
 						_KRADetailsII.KRADetailsIIContext = kradetails2[0];
 
@@ -373,8 +373,8 @@ namespace FenraTo.ClientMasterInst
 
 					// The contract parameter grid is fed through ItemsSource directly, not through
 					// a context property.
-					_InstParameter.grdContaram.ItemsSource = DeCompressor.Execute<List<FenraTo.Model.ContractParameterSC>>(L_LSC_EditList[17].ListItem);
-					var Institutionalparameter = DeCompressor.Execute<List<FenraTo.Model.InstitutionalParameterSC>>(L_LSC_EditList[18].ListItem);
+					_InstParameter.grdContaram.ItemsSource = DeCompressor.Execute<List<Model.ContractParameterSC>>(L_LSC_EditList[17].ListItem);
+					var Institutionalparameter = DeCompressor.Execute<List<Model.InstitutionalParameterSC>>(L_LSC_EditList[18].ListItem);
 
 					if (Institutionalparameter != null && Institutionalparameter.Count > 0)
 						_InstParameter.InstitutionParameterContext = Institutionalparameter[0];
@@ -384,22 +384,22 @@ namespace FenraTo.ClientMasterInst
 					#region Brokerageparameter1
 					// Slot 25 (extra levies) belongs to this tab, while slots 23–24 go to the
 					// second brokerage tab.
-					_BrokerageI.JobbingDetailContext = DeCompressor.Execute<List<FenraTo.Model.JobbingBrokSC>>(L_LSC_EditList[21].ListItem);
-					_BrokerageI.DeliveryDetailContext = DeCompressor.Execute<List<FenraTo.Model.DeliveryBrokSC>>(L_LSC_EditList[22].ListItem);
+					_BrokerageI.JobbingDetailContext = DeCompressor.Execute<List<Model.JobbingBrokSC>>(L_LSC_EditList[21].ListItem);
+					_BrokerageI.DeliveryDetailContext = DeCompressor.Execute<List<Model.DeliveryBrokSC>>(L_LSC_EditList[22].ListItem);
 
-					_BrokerageI.ExtraLeviesContext = DeCompressor.Execute<List<FenraTo.Model.ExtraLeviesChargesSC>>(L_LSC_EditList[25].ListItem);
+					_BrokerageI.ExtraLeviesContext = DeCompressor.Execute<List<Model.ExtraLeviesChargesSC>>(L_LSC_EditList[25].ListItem);
 						#endregion
 
 					#region Brokerageparameter2
 
-					_BrokerageII.TurnoverDetailContext = DeCompressor.Execute<List<FenraTo.Model.TurnoverBrokSC>>(L_LSC_EditList[23].ListItem);
-					_BrokerageII.CarryfwdDetailContext = DeCompressor.Execute<List<FenraTo.Model.CarryForwardBrokSC>>(L_LSC_EditList[24].ListItem);
+					_BrokerageII.TurnoverDetailContext = DeCompressor.Execute<List<Model.TurnoverBrokSC>>(L_LSC_EditList[23].ListItem);
+					_BrokerageII.CarryfwdDetailContext = DeCompressor.Execute<List<Model.CarryForwardBrokSC>>(L_LSC_EditList[24].ListItem);
 
 					#endregion
 
 					#region Brokerageparameter3
 
-					var ExtraCharges = DeCompressor.Execute<List<FenraTo.Model.ExtraChargesSC>>(L_LSC_EditList[26].ListItem);
+					var ExtraCharges = DeCompressor.Execute<List<Model.ExtraChargesSC>>(L_LSC_EditList[26].ListItem);
 					if (ExtraCharges != null && ExtraCharges.Count > 0)
 						_BrokerageIII.ExtraChargesContext = ExtraCharges[0];
 						#endregion
@@ -408,8 +408,8 @@ namespace FenraTo.ClientMasterInst
 
 					// SMS details bind as a full list. The user-defined record also becomes the
 					// DataContext of its group box.
-					_SmsUserDefine.SmsDetailsContext = DeCompressor.Execute<List<FenraTo.Model.SmsDetailsSC>>(L_LSC_EditList[27].ListItem);
-					var UserdefinedDetails = DeCompressor.Execute<List<FenraTo.Model.UserdefinedDetailsSC>>(L_LSC_EditList[28].ListItem);
+					_SmsUserDefine.SmsDetailsContext = DeCompressor.Execute<List<Model.SmsDetailsSC>>(L_LSC_EditList[27].ListItem);
+					var UserdefinedDetails = DeCompressor.Execute<List<Model.UserdefinedDetailsSC>>(L_LSC_EditList[28].ListItem);
 					if (UserdefinedDetails != null && UserdefinedDetails.Count > 0)
 					{
 
@@ -422,7 +422,7 @@ namespace FenraTo.ClientMasterInst
 					#region CentralKycdetails
 
 					// Central KYC details sit in the last slot read, 36.
-					var CentralKycDetails = DeCompressor.Execute<List<FenraTo.Model.CentralKycDetailsSC>>(L_LSC_EditList[36].ListItem);
+					var CentralKycDetails = DeCompressor.Execute<List<Model.CentralKycDetailsSC>>(L_LSC_EditList[36].ListItem);
 
 					if (CentralKycDetails != null && CentralKycDetails.Count > 0)
 					{
