@@ -83,7 +83,7 @@ namespace FenraTo.ClientMaster
                     // The record is wrapped in a one-item list of serialized strings and then
                     // compressed, so the receiving side must unwrap the same shape.
                     List<Model.ListContainer> _ClientData = new List<Model.ListContainer>();
-                    _ClientData.Add(new Model.ListContainer() { ListItem = Client.Serialize(objClient) });
+                    _ClientData.Add(new Model.ListContainer() { ListItem = Serialization.Client.Serialize(objClient) });
                     byte[] ByteListData = DeCompressor.ExecuteCompressInByte<List<Model.ListContainer>>(_ClientData);
 
                     // A new GUID per deletion keeps two uploads, even of the same client, from

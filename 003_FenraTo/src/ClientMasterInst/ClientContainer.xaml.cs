@@ -280,7 +280,7 @@ namespace FenraTo.ClientMasterInst
                 ClientInformationSC _ClientDelete = _ClientInformation != null ? _ClientInformation.ClientInformationContext : new ClientInformationSC();
                 List<ListContainer> DeleteClient = new List<ListContainer>();
                 // The payload is a list holding exactly one serialized client.
-                DeleteClient.Add(new ListContainer { ListItem = Client.Serialize(_ClientDelete) });
+                DeleteClient.Add(new ListContainer { ListItem = Serialization.Client.Serialize(_ClientDelete) });
                 byte[] ClientMasterAdd = DeCompressor.ExecuteCompressInByte(DeleteClient);
                 // A new GUID in each file name keeps two deletions from overwriting each other's
                 // upload.
