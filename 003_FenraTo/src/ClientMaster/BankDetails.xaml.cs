@@ -19,13 +19,10 @@ namespace FenraTo.ClientMaster
     using DevExpress.Xpf.LayoutControl;
     using DevExpress.Xpf.Docking;
     using System.Windows.Threading;
-    using LD.Model;
     using DevExpress.Xpf.Ribbon;
     using DevExpress.Xpf.Bars;
     using DevExpress.Xpf.Core;
     using DevExpress.XtraPrinting;
-    using LD.Model.Reports;
-    using LD.Model.Resources;
 
     public partial class BankDetails : BaseControl, IBaseControl
     {
@@ -1413,7 +1410,7 @@ namespace FenraTo.ClientMaster
                     cbcPayoutStatus.Focus();
             }
         }
-        private void grVWBankDetail_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void grVWBankDetail_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (UserAction.CrudState != null)
             {
@@ -1441,7 +1438,7 @@ namespace FenraTo.ClientMaster
                 }
             }
         }
-        private void grVWDpDetail_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void grVWDpDetail_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (UserAction.CrudState != null)
             {

@@ -1,4 +1,3 @@
-using LDMain.Helper;
 using System;
 using System.Windows;
 using System.Windows.Controls;
@@ -6,7 +5,7 @@ using System.Collections.Generic;
 using FenraTo.MasterProxy;
 using System.Linq;
 using AppControls;
-using LD.Model;
+using Model;
 using FenraTo.ClientMaster.Helper;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Grid.LookUp;
@@ -552,7 +551,7 @@ namespace FenraTo.ClientMaster
                 grvwExtraLevies = null;
             }
             _contentLoaded = false;
-            _CurrActionControl = _CurrActionControl1 = _CurrCRUDControl = null;
+            _CurrActionControl = null; _CurrActionControl1 = null; _CurrCRUDControl = null;
             this.LayoutRoot = null;
         }
         #endregion

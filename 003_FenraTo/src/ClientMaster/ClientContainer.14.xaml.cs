@@ -1,9 +1,8 @@
 using System;
 using System.Windows.Controls;
 using AppControls;
-using LD.Model;
+using Model;
 using System.Windows;
-using LDAddon.bll;
 
 namespace FenraTo.ClientMaster
 {
@@ -14,12 +13,6 @@ namespace FenraTo.ClientMaster
         /// every document added from this screen.
         /// </summary>
         DesktopNavigation _desktopNavigationRef = DesktopNavigation.GetInstance();
-
-        public ClientContainer()
-        {
-            InitializeComponent();
-            _SampleData.Source = Clientcode.ClientID;
-        }
 
         /// <summary>
         /// Remark :  this method for reacord increase Decrase

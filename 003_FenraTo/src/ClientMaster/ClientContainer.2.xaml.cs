@@ -7,12 +7,10 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Documents;
 using DevExpress.Xpf.Core;
-using FenraTo.ClientMaster.clsGlobal;
 using System.ServiceModel;
-using FenraTo.ClientMaster.Serialization;
+using Serialization;
 using DevExpress.Xpf.Controls;
-using LD.Model;
-using AppControls.FileNotification;
+using Model;
 
 
 namespace FenraTo.ClientMaster
@@ -64,7 +62,7 @@ namespace FenraTo.ClientMaster
         {
             // The firm check runs first, so a blocked firm gets the message even when no client
             // code is entered.
-            if ((ExcludeFirm() == true) && (Helper.ClientAddEditChk()))
+            if ((ExcludeFirm() == true) && (FenraTo.Helper.ClientAddEditChk()))
             {
                 MessageHelper.Show("Record Deletion has been disabled at your End.", "Client Deletion");
             }
@@ -85,7 +83,7 @@ namespace FenraTo.ClientMaster
                     // The record is wrapped in a one-item list of serialized strings and then
                     // compressed, so the receiving side must unwrap the same shape.
                     List<Model.ListContainer> _ClientData = new List<Model.ListContainer>();
-                    _ClientData.Add(new Model.ListContainer() { ListItem = Client.Serialize(objClient) });
+                    _ClientData.Add(new Model.ListContainer() { ListItem = Serialization.Client.Serialize(objClient) });
                     byte[] ByteListData = DeCompressor.ExecuteCompressInByte<List<Model.ListContainer>>(_ClientData);
 
                     // A new GUID per deletion keeps two uploads, even of the same client, from
@@ -119,7 +117,7 @@ namespace FenraTo.ClientMaster
         {
             lytgrpheading.Header = "Client Details - EDIT Mode";
 
-            if ((ExcludeFirm() == true) && (Helper.ClientAddEditChk()))
+            if ((ExcludeFirm() == true) && (FenraTo.Helper.ClientAddEditChk()))
             {
                 MessageHelper.Show("Record Edit has been disabled at your End.", "Client Deletion");
                 return true;
@@ -341,7 +339,7 @@ namespace FenraTo.ClientMaster
         {
             lytgrpheading.Header = "Client Details - ADD Mode";
 
-            if ((ExcludeFirm() == true) && (Helper.ClientAddEditChk()))
+            if ((ExcludeFirm() == true) && (FenraTo.Helper.ClientAddEditChk()))
             {
                 MessageHelper.Show("Record Add has been disabled at your End.", "Client Deletion");
             }

@@ -14,10 +14,7 @@ using DevExpress.XtraReports.UI;
 using DevExpress.XtraPrinting;
 using System.Windows.Documents;
 using AppControls;
-using LD.Model;
-using FenraTo.ClientMaster.AldeRia;
-using FenraTo.ClientMaster.ClientMaster;
-using FenraTo.ClientMaster.Serialization;
+using Serialization;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
@@ -202,7 +199,7 @@ namespace FenraTo.ClientMaster
                         // The first ten characters of the date's string form are taken as the date
                         // part and read as dd/MM/yyyy with en-GB rules; Helper.year4Dig is applied
                         // to that text before parsing.
-                        DateTime Guarddob = DateTime.ParseExact(Helper.year4Dig(objMGuardian.Dtguardiandob.ToString().Substring(0, 10)), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                        DateTime Guarddob = DateTime.ParseExact(FenraTo.Helper.year4Dig(objMGuardian.Dtguardiandob.ToString().Substring(0, 10)), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                         // A date of birth after today is skipped here, so only past or current
                         // dates are checked against the age limit.
                         if (Guarddob <= DateTime.Today)
@@ -460,50 +457,50 @@ namespace FenraTo.ClientMaster
                             // The order of these entries is positional: each slot is one section
                             // of the record, so adding, removing or reordering a line shifts every
                             // later section for whatever reads the package.
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objkraclientdetails1) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objkraclientdetails2) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstBankDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstDpDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objOtherInformation) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objBillDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstjobbing) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstdelivery) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstturnover) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstCarryfwd) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstExtraLevies) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objExtraCharges) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objClientInformationDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objextraDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstgroupMasterSC) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstContractparam) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objinstparam) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objMnominee) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objMGuardian) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstOtherincomedetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objOtherdetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstSegmentDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstProductDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstRemmisserDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstRemmisserExchDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstSmsDefine) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objUdefindDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objGroupTag) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objWapService) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objRemissierDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objclientAccessdetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objSecondhold) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objThirdHold) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objFatcaDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objFatcaDetailsI) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objSHFatcaDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objTHFatcaDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objNonIndFatcaDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objCentralKycDetails) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(lstCommodityItem) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objSecondNominee) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objsecondGurd) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objthirdNominee) });
-                            msg.Add(new ListContainer { ListItem = Client.Serialize(objthirdgurd) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objkraclientdetails1) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objkraclientdetails2) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstBankDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstDpDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objOtherInformation) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objBillDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstjobbing) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstdelivery) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstturnover) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstCarryfwd) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstExtraLevies) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objExtraCharges) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objClientInformationDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objextraDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstgroupMasterSC) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstContractparam) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objinstparam) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objMnominee) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objMGuardian) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstOtherincomedetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objOtherdetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstSegmentDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstProductDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstRemmisserDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstRemmisserExchDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstSmsDefine) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objUdefindDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objGroupTag) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objWapService) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objRemissierDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objclientAccessdetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objSecondhold) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objThirdHold) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objFatcaDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objFatcaDetailsI) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objSHFatcaDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objTHFatcaDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objNonIndFatcaDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objCentralKycDetails) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(lstCommodityItem) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objSecondNominee) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objsecondGurd) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objthirdNominee) });
+                            msg.Add(new ListContainer { ListItem = Serialization.Client.Serialize(objthirdgurd) });
 
                             // A blank first name does not add to the error list; focus moves to
                             // the first name box and the save is cancelled without uploading.

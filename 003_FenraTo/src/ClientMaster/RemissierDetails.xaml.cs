@@ -7,10 +7,8 @@ using System.Windows.Threading;
 
 using Model;
 using FenraTo;
-using FenraTo.Helpers;
 using FenraTo.MasterProxy;
 using FenraTo.ClientMaster.Helper;
-using FenraTo.EvnoNia;
 
 
 using AppControls;
@@ -235,7 +233,7 @@ namespace FenraTo.ClientMaster
                     }
                     // Editing is enabled again only when the screen is in update mode. Otherwise
                     // getRecord's read-only state remains.
-                    if (this.UserAction.CrudState == "Updated")
+                    if (UserAction.CrudState == "Updated")
                     {
                         grvwRemiExch.AllowEditing = true;
                         grvwSubbrok.AllowEditing = true;
@@ -319,7 +317,7 @@ namespace FenraTo.ClientMaster
                         RemiExchZoom(this, new EventArgs());
                 }
             }
-            catch (Exception ex) { EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
+            catch (Exception ex) { FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
         }
 
         private void grvwSubbrok_CellValueChanged(object sender, CellValueChangedEventArgs e)

@@ -10,7 +10,6 @@ using System.ServiceModel;
 using System.Linq;
 using DevExpress.Xpf.Core;
 using DevExpress.Utils;
-using AldeRia.bll;
 using System.Reflection;
 using FenraTo.MasterProxy;
 using DevExpress.Xpf.Grid.LookUp;
@@ -346,7 +345,7 @@ namespace FenraTo.ClientMasterInst
 
         /// <summary>
         /// When a delivery code is edited, the user is asked whether to copy it to all rows. Yes
-        /// (Result.OK) writes the new code into the edited row and every visible row below it. Rows
+        /// (Result.Yes) writes the new code into the edited row and every visible row below it. Rows
         /// above the edited row are not changed.
         /// </summary>
         private void grVwDelivery_CellValueChanging(object sender, CellValueChangedEventArgs e)
@@ -359,7 +358,7 @@ namespace FenraTo.ClientMasterInst
                 if (_CancelDelivery == false)
                 {
                     var result = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                    if (result == AppControls.ErrorWindow.Result.OK)
+                    if (result == AppControls.ErrorWindow.Result.Yes)
                     {
                         int rowHandle = e.RowHandle;
                         // VisibleRowCount limits the copy to rows the view shows. For example,
@@ -386,7 +385,7 @@ namespace FenraTo.ClientMasterInst
                 if (_CancelJobbing == false)
                 {
                     var result = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                    if (result == AppControls.ErrorWindow.Result.OK)
+                    if (result == AppControls.ErrorWindow.Result.Yes)
                     {
                         int rowHandle = e.RowHandle;
                         for (int i = rowHandle; i <= grdJobbing.VisibleRowCount - 1; i++)
@@ -411,7 +410,7 @@ namespace FenraTo.ClientMasterInst
                 if (_CancelTurn == false)
                 {
                     var result = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                    if (result == AppControls.ErrorWindow.Result.OK)
+                    if (result == AppControls.ErrorWindow.Result.Yes)
                     {
                         int rowHandle = e.RowHandle;
                         for (int i = rowHandle; i <= grdTurnover.VisibleRowCount - 1; i++)
@@ -435,7 +434,7 @@ namespace FenraTo.ClientMasterInst
                 if (_CancelFlag == false)
                 {
                     var result = MessageHelper.Show("Mark this to All?", "Confirmation", MsgBoxBtnType.YesNoCancel);
-                    if (result == AppControls.ErrorWindow.Result.OK)
+                    if (result == AppControls.ErrorWindow.Result.Yes)
                     {
                         int rowHandle = e.RowHandle;
                         for (int i = rowHandle; i <= grdExtraLevies.VisibleRowCount - 1; i++)
@@ -785,7 +784,7 @@ namespace FenraTo.ClientMasterInst
 
                 // In update mode the code lookups are loaded after the rows, so the lookup columns
                 // can show and edit the stored codes.
-                if (this.UserAction.CrudState == "Updated")
+                if (UserAction.CrudState == "Updated")
                 {
                     grdJobbing.Columns[2].AllowEditing = DefaultBoolean.True;
                     grdDelivery.Columns[2].AllowEditing = DefaultBoolean.True;
@@ -885,7 +884,7 @@ namespace FenraTo.ClientMasterInst
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -906,7 +905,7 @@ namespace FenraTo.ClientMasterInst
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void grvwExtraLevies_RowDoubleclick(object sender, RowDoubleClickEventArgs e)
@@ -924,7 +923,7 @@ namespace FenraTo.ClientMasterInst
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -941,7 +940,7 @@ namespace FenraTo.ClientMasterInst
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

@@ -6,20 +6,13 @@ using AppControls;
 using FenraTo.MasterProxy;
 using Model;
 using System.Drawing.Printing;
-using System.Printing;
 using DevExpress.Xpf.Grid;
-using LDMainIni;
-using LDMain.Mainresources;
-using PelderixMasterGlobalRes;
 using Microsoft.Win32;
 using System.Resources;
 using String = System.String;
-using LDMain.Helpers;
-using AddonGlblResources;
 using TalteTra;
 using System.Net.Mail;
 using System.Timers;
-using System.Printing.IndexedProperties;
 #endregion
 namespace FenraTo.ClientMaster
 {
