@@ -9,7 +9,6 @@ using System.Windows.Controls;
 using AppControls;
 
 using ServerSerialization;
-using DeCompress;
 using FenraTo;
 using FenraTo.LDErrorWriter;
 using FenraTo.AddonProxy;

@@ -1,12 +1,9 @@
 using System;
-using LD.Model;
-using LD.Model.GeneralUtilities;
-using FenraTo.GeneralUtilities.ViewModel;
+using Model;
 using System.Windows;
 using AppControls;
 using LD;
 using DevExpress.Data.Filtering;
-using LDMain.MasDataManagement.MasterCollections;
 using DevExpress.XtraPrinting;
 using System.IO;
 using System.Windows.Controls;
@@ -15,7 +12,6 @@ using DevExpress.Xpf.Editors;
 using TalteTra;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrinting.Native;
-using LDMain.LDReports.ReportsWPF;
 using System.IO.Packaging;
 using DevExpress.Utils.Controls;
 using DevExpress.Office.Layout;
@@ -24,8 +20,6 @@ using DevExpress.ClipboardSource.SpreadsheetML;
 using Xceed.Wpf.Toolkit;
 using DevExpress.Xpf.Bars;
 using DevExpress.XtraReports.UI;
-using ProxyPOC;
-using ProxyBSE;
 
 namespace FenraTo.GeneralUtilities
 {

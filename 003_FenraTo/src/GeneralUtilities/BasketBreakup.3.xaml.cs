@@ -18,15 +18,12 @@ using AppControls;
 using TalteTra;
 using FenraTo.AddonProxy;
 using FenraTo.MainReportProxy;
-using LDMain.SqlListDataServiceWeb;
-using LDMain.ApplicationPropertiesProxy;
 using FenraTo.LDErrorWriter;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraReports.UI;
 using DevExpress.Printing.Core.Native;
 using DevExpress.Xpf.Reporting;
 using FenraTo.ReportDataProxy;
-using System.Windows.Common.Controls;
 using DevExpress.Xpf.Layout.Core;
 using Model;
 using DevExpress.Xpf.Core;
@@ -35,7 +32,7 @@ using System.ServiceModel;
 
 namespace FenraTo.GeneralUtilities
 {
-    public partial class BasketBreakup : BaseControl, System.Windows.Markup.IComponentConnector
+    public partial class BasketBreakup : BaseControl
     {
         #region ButtonFunction
 
@@ -189,7 +186,7 @@ namespace FenraTo.GeneralUtilities
                     int lnMode = 0;
 
                     IsLoading = true;
-                    mMainClient.getDosSaudaregisterCompleted += new EventHandler<getDosSaudaregisterCompletedEventArgs>(mClient_getDosSaudaregisterCompleted);
+                    mMainClient.getDosSaudaregisterCompleted += new EventHandler<FenraTo.MainReportProxy.getDosSaudaregisterCompletedEventArgs>(mClient_getDosSaudaregisterCompleted);
                     mMainClient.getDosSaudaregisterAsync(COROWNO, tccomp, CNAME, dtTransaction.DateTime, lcEndDate, lctowhom, _PrintOptionsSC.OutputIndex, lnCopies, _PrintOptionsSC.cFileName, OptionName, lnMode, 0);
                 }
                 IsLoading = true;
@@ -201,14 +198,14 @@ namespace FenraTo.GeneralUtilities
             }
         }
 
-        void mClient_getDosSaudaregisterCompleted(object sender, getDosSaudaregisterCompletedEventArgs e)
+        void mClient_getDosSaudaregisterCompleted(object sender, FenraTo.MainReportProxy.getDosSaudaregisterCompletedEventArgs e)
         {
             try
             {
                 IsLoading = false;
                 // Unhook the handler before doing any work. This keeps a later call on the same
                 // client from running this handler a second time.
-                mMainClient.getDosSaudaregisterCompleted -= new EventHandler<getDosSaudaregisterCompletedEventArgs>(mClient_getDosSaudaregisterCompleted);
+                mMainClient.getDosSaudaregisterCompleted -= new EventHandler<FenraTo.MainReportProxy.getDosSaudaregisterCompletedEventArgs>(mClient_getDosSaudaregisterCompleted);
                 // Index 2 builds the report on the client. The zip is unpacked first, and the
                 // report is given its name with ".zip" stripped off. If the unzip fails, the catch
                 // below logs it and puts focus back on the start date.

@@ -28,7 +28,7 @@ using DevExpress.Utils;
 
 namespace FenraTo.GeneralUtilities
 {
-	public partial class BasketBreakup : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+	public partial class BasketBreakup : BaseControl, IBaseControl
 	{
 		/// <summary>
 		/// Toggles which columns can be edited from the newly focused row's Nselect flag. When the

@@ -1,7 +1,5 @@
 using AppControls;
-using EODExchProxy;
 using TalteTra;
-using LDMain.Attachments;
 using FenraTo.LDErrorWriter;
 using FenraTo.SystemSupportProxy;
 using Model;
@@ -19,20 +17,11 @@ using System.Diagnostics;
 using DevExpress.Data.Extensions;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;
-using Account = BankPaymentProxy.Account;
-using BankPaymentProxy;
 using System.Collections.Concurrent;
-using ProductionProxy;
 using DevExpress.Xpf.Grid;
 using DevExpress.Printing;
 using DevExpress.XtraReports.UI;
-using ReportIDS;
-using LDMain.Utilities;
 using System.Data;
-using PrintPDF;
-using ConfirmationProxy;
-using ContractNoteGeneration;
-using static FenraTo.FinancialCenter.ChequeUtility;
 
 namespace FenraTo.GeneralUtilities
 {

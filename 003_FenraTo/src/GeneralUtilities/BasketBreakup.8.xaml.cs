@@ -5,9 +5,7 @@ using System.Windows.Input;
 using AppControls;
 using System.Windows.Interactivity;
 using LD.Report;
-using LD.ReportService;
 
-using FenraTo.ExceptionHandler;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors;
 using DevExpress.XtraPrinting;
@@ -15,7 +13,6 @@ using System.ServiceModel;
 using System.Windows.Threading;
 using System.IO.Compression;
 using System.Data.SqlClient;
-using LD.UID;
 #region genutlity Uses
 using System.Windows.Media.Converters;
 using DevExpress.Xpf.Editors.Settings;
@@ -23,7 +20,6 @@ using Microsoft.Win32;
 using FenraTo.MasterProxy;
 using FenraTo.AddonProxy;
 using Model;
-using TalteTra.DocViewService;
 using FenraTo.GeneralUtilities;
 using FenraTo.SystemSupportProxy;
 using FenraTo.DayToDayProxy;

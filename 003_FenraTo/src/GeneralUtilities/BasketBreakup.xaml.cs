@@ -1,9 +1,7 @@
 using AppControls;
 using Model;
 using FenraTo.Master;
-using LDMain.Reports;
 using FenraTo.LDErrorWriter;
-using LDMain.TransfareUtility;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -20,7 +18,7 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraPrintingLinks;
-using LDMain.TransactionUpload;
+using FenraTo.SystemSupport.TransactionUpload;
 using System.IO;
 
 namespace FenraTo.GeneralUtilities

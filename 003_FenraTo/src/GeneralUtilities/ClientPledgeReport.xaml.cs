@@ -8,17 +8,14 @@ using Model;
 using FenraTo.MISReportProxy;
 using System.Management;
 using System.ServiceModel;
-using LD.Admin;
 using DevExpress.Xpf.Core;
 using System.Windows.Controls;
 using System.Linq;
 using FenraTo.ReportDataProxy;
 using System.IO;
 using FenraTo.AddonProxy;
-using LD.Domain;
 using DevExpress.Xpf.Printing;
 using FenraTo.ReportProgressDuplexProxy;
-using ShareShourceNonservice.Flipper;
 using DevExpress.XtraPrinting;
 using System.Timers;
 
@@ -1264,15 +1261,15 @@ namespace FenraTo.GeneralUtilities
             }
             loWebSrv = ServiceFactory.CreateQuanevoDataClient();
 
-            loWebSrv.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
+            loWebSrv.getClientlisttableCompleted += new EventHandler<FenraTo.QueryDataProxy.getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
             loWebSrv.getClientlisttableAsync(23, lcFilter, null);
 
         }
 
 
-        void loWebSrv_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        void loWebSrv_getClientlisttableCompleted(object sender, FenraTo.QueryDataProxy.getClientlisttableCompletedEventArgs e)
         {
-            loWebSrv.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
+            loWebSrv.getClientlisttableCompleted -= new EventHandler<FenraTo.QueryDataProxy.getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
             IsLoading = false;
             try
             {
@@ -1511,7 +1508,7 @@ namespace FenraTo.GeneralUtilities
             }
             if (loWebSrv != null)
             {
-                loWebSrv.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
+                loWebSrv.getClientlisttableCompleted -= new EventHandler<FenraTo.QueryDataProxy.getClientlisttableCompletedEventArgs>(loWebSrv_getClientlisttableCompleted);
                 loWebSrv.getFormAssignSettingCompleted -= new EventHandler<getFormAssignSettingCompletedEventArgs>(loWebSrv_getFormAssignSettingCompleted);
                 loWebSrv = null;
             }

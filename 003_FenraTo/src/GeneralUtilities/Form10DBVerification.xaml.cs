@@ -2,12 +2,8 @@
 using AppControls;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using SolvoRa.Report;
 using FenraTo;
 using FenraTo.AddonProxy;
-using LDMain.GeneratedReports.GeneratedFiles;
-using LDMain.GeneratedReports.LDUtilities;
-using LDMain.GeneratedReports.ReportPreview;
 using FenraTo.LDErrorWriter;
 using Model;
 using System;

@@ -6,16 +6,14 @@ using System.Windows.Documents;
 using System.Windows.Ink;
 using System.Windows.Input;
 using System.Windows.Media.Animation;
-using AddonMDI;
 using DevExpress.Xpf.Grid;
 using AppControls;
 using System.Collections.Generic;
 using System.ServiceModel;
 
 using FenraTo;
-using LDMain.Model;
+using Model;
 using FenraTo.LDErrorWriter;
-using AddonMDI;
 using System.Windows.Threading;
 using System.Linq;
 using TalteTra;

@@ -258,7 +258,7 @@ namespace FenraTo.GeneralUtilities
                     lcAlphabet = " and fibsacct like '" + rdo + "%' ";
 
                 mSearchBox.GridControl.ShowLoadingPanel = true;
-                dayProxy.SearchCashCompanyMasterCompleted += new System.EventHandler<SearchCashCompanyMasterCompletedEventArgs>(dayProxy_SearchCashCompanyMasterCompleted);
+                dayProxy.SearchCashCompanyMasterCompleted += new System.EventHandler<FenraTo.DayToDayProxy.SearchCashCompanyMasterCompletedEventArgs>(dayProxy_SearchCashCompanyMasterCompleted);
                 dayProxy.SearchCashCompanyMasterAsync(lcAlphabet);
 
                 mSearchBox.RadioButtonChecked -= new System.EventHandler(mSearchBox_RadioButtonChecked);
@@ -271,12 +271,12 @@ namespace FenraTo.GeneralUtilities
             {
                 IsLoading = true;
                 dayProxy = ServiceFactory.CreateDayToDayClient();
-                dayProxy.SearchCashCompanyMasterCompleted += new System.EventHandler<SearchCashCompanyMasterCompletedEventArgs>(dayProxy_SearchCashCompanyMasterCompleted1);
+                dayProxy.SearchCashCompanyMasterCompleted += new System.EventHandler<FenraTo.DayToDayProxy.SearchCashCompanyMasterCompletedEventArgs>(dayProxy_SearchCashCompanyMasterCompleted1);
                 dayProxy.SearchCashCompanyMasterAsync("and Company.Oowncode='" + leScrip.DisplayText.Replace("'", "''") + "'");
             }
         }
 
-        private void dayProxy_SearchCashCompanyMasterCompleted1(object sender, SearchCashCompanyMasterCompletedEventArgs e)
+        private void dayProxy_SearchCashCompanyMasterCompleted1(object sender, FenraTo.DayToDayProxy.SearchCashCompanyMasterCompletedEventArgs e)
         {
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error, string.Empty) && DeCompressor.Execute(e.Result, out mListContainer, true, string.Empty, string.Empty))
@@ -290,7 +290,7 @@ namespace FenraTo.GeneralUtilities
             }
         }
 
-        private void dayProxy_SearchCashCompanyMasterCompleted(object sender, SearchCashCompanyMasterCompletedEventArgs e)
+        private void dayProxy_SearchCashCompanyMasterCompleted(object sender, FenraTo.DayToDayProxy.SearchCashCompanyMasterCompletedEventArgs e)
         {
             if (DeCompressor.ErrorHandle(e.Error, string.Empty) && DeCompressor.Execute(e.Result, out mListContainer, true, string.Empty, string.Empty))
             {

@@ -12,7 +12,6 @@ using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.UtilityServiceProxy;
 using Model;
-using FenraTo.GeneralUtilities.Construction;
 using System.Windows.Controls.Primitives;
 using DevExpress.Xpf.Editors;
 using System.Reflection;

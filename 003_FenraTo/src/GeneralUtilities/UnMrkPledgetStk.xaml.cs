@@ -383,14 +383,14 @@ namespace FenraTo.GeneralUtilities
                     fContent = " and fibsacct like '" + mStr.Replace("'", "''") + "%' ";
                 }
                 mSearchBox.GridControl.ShowLoadingPanel = true;
-                dayProxy.SearchCashCompanyMasterCompleted += new EventHandler<SearchCashCompanyMasterCompletedEventArgs>(dayProxy_SearchCashCompanyMasterCompleted);
+                dayProxy.SearchCashCompanyMasterCompleted += new EventHandler<FenraTo.DayToDayProxy.SearchCashCompanyMasterCompletedEventArgs>(dayProxy_SearchCashCompanyMasterCompleted);
                 dayProxy.SearchCashCompanyMasterAsync(fContent);
                 mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
 
             }
         }
 
-        void dayProxy_SearchCashCompanyMasterCompleted(object sender, SearchCashCompanyMasterCompletedEventArgs e)
+        void dayProxy_SearchCashCompanyMasterCompleted(object sender, FenraTo.DayToDayProxy.SearchCashCompanyMasterCompletedEventArgs e)
         {
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out mListContainer))
             {
@@ -502,13 +502,13 @@ namespace FenraTo.GeneralUtilities
                 {
                     IsLoading = true;
                     dayProxy = ServiceFactory.CreateDayToDayClient();
-                    dayProxy.SearchCashCompanyMasterCompleted += new EventHandler<SearchCashCompanyMasterCompletedEventArgs>(dayProxy_SearchCashCompanyMasterCompleted1);
+                    dayProxy.SearchCashCompanyMasterCompleted += new EventHandler<FenraTo.DayToDayProxy.SearchCashCompanyMasterCompletedEventArgs>(dayProxy_SearchCashCompanyMasterCompleted1);
                     dayProxy.SearchCashCompanyMasterAsync("and Company.Oowncode='" + (leScrip.DisplayText ?? string.Empty).Replace("'", "''") + "'");
                 }
             }
         }
 
-        void dayProxy_SearchCashCompanyMasterCompleted1(object sender, SearchCashCompanyMasterCompletedEventArgs e)
+        void dayProxy_SearchCashCompanyMasterCompleted1(object sender, FenraTo.DayToDayProxy.SearchCashCompanyMasterCompletedEventArgs e)
         {
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out mListContainer))
@@ -585,7 +585,7 @@ namespace FenraTo.GeneralUtilities
             if (dayProxy != null)
             {
                 dayProxy.Abort();
-                dayProxy.SearchCashCompanyMasterCompleted -= new EventHandler<SearchCashCompanyMasterCompletedEventArgs>(dayProxy_SearchCashCompanyMasterCompleted);
+                dayProxy.SearchCashCompanyMasterCompleted -= new EventHandler<FenraTo.DayToDayProxy.SearchCashCompanyMasterCompletedEventArgs>(dayProxy_SearchCashCompanyMasterCompleted);
                 dayProxy = null;
             }
 

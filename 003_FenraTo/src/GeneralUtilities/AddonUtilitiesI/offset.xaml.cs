@@ -5,7 +5,7 @@ using System.Windows.Controls;
 using System.Windows.Input;
 using DevExpress.Xpf.Grid;
 using AppControls;
-using AppControls.Serialization;
+using Serialization;
 using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using Model;

@@ -15,11 +15,8 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
     using FenraTo.UtilityServiceProxy;
     using System.ServiceModel;
     using FenraTo.MainReportProxy;
-    using LDMain.DerivativesReportProxy;
-    using LDMain.ClosingJournalProxy;
     using FenraTo.MasterProxy;
     using System.IO;
-    using Modulus.Addons.SessionCore;
     using DevExpress.Xpf.DocumentPreview;
 
     using DevExpress.XtraRichEdit;
@@ -30,9 +27,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
     using System.IO.Compression;
     using DevExpress.XtraPrinting;
 
-    using LDMain.GuiPreferencesProxy;
 
-    using LDMain.UtilityProxy;
 
     using FenraTo.DayToDayProxy;
 

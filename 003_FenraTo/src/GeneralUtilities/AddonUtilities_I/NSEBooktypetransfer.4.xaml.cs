@@ -11,7 +11,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Xml.Linq;
 using FenraTo.AddonProxy;
-using LDAddon.bll;
 using Model;
 
 

@@ -451,8 +451,6 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             }
         }
 
-        List<Model.dealerpsw> listregsec;
-        List<Model.dealerpsw> listregsec1;
         /// <summary>
         /// Splits the decompressed result into passed and failed registration records, then loads
         /// them into the two grids.

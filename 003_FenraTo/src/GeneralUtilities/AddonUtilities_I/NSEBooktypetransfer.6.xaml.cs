@@ -7,9 +7,6 @@ using DevExpress.Mvvm.Native;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Core.ConditionalFormatting;
 using DevExpress.Xpf.Grid;
-using FenraTo.OtherModules.BseModules.API;
-using FenraTo.OtherModules.NseModules.API.Pdfpanreport;
-using FenraTo.OtherModules.NseModules.API.Pdfpanreport.CamsResponseSample;
 using System.Windows.Threading;
 using static FenraTo.GeneralUtilities.AddonUtilities_I.NSEBooktypetransfer;
 

@@ -4,14 +4,12 @@ using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
-using TalteTra.SharedModules;
 using AppControls;
 using DevExpress.Xpf.Controls;
 using FenraTo.UtilityServiceProxy;
 using System.IO;
 using Microsoft.Win32;
 using DevExpress.Xpf.Editors;
-using LD.Model;
 using System.Data;
 using FenraTo.SystemSupportProxy;
 using FenraTo.DayToDayProxy;
@@ -456,7 +454,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
         {
             mSearchBox.GridControl.ShowLoadingPanel = true;
             mClient = ServiceFactory.CreateSystemSupportClient();
-            mClient.getClientListCompleted += new EventHandler<getClientListCompletedEventArgs>(mClient_getClientListCompleted);
+            mClient.getClientListCompleted += new EventHandler<FenraTo.SystemSupportProxy.getClientListCompletedEventArgs>(mClient_getClientListCompleted);
 
             // The search edit's own Name is sent as the client-list request argument.
             mClient.getClientListAsync(((MySearchEdit)sender).Name);
@@ -510,7 +508,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             }
         }
 
-        private void mClient_getClientListCompleted(object sender, getClientListCompletedEventArgs e)
+        private void mClient_getClientListCompleted(object sender, FenraTo.SystemSupportProxy.getClientListCompletedEventArgs e)
         {
             IsLoading = false;
             mSearchBox.GridControl.ShowLoadingPanel = false;

@@ -2,15 +2,10 @@ using AppControls;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
-using LD.Addon;
-using LD.Model;
-using LDAddon.bll;
-using SolvoRa.Report;
+using Model;
 using System;
 using System.Windows;
 using System.Windows.Controls;
-using LD.Core;
-using LD.GenerateReport;
 
 namespace FenraTo.GeneralUtilities.AddonUtilities_I
 {

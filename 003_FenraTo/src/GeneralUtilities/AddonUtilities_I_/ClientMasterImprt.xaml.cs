@@ -12,7 +12,7 @@ using AppControls;
 using System.Windows.Threading;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Editors;
-using FenraTo.EvnoNia;
+using FenraTo.LDErrorWriter;
 using FenraTo.SystemSupportProxy;
 using DevExpress.Xpf.Editors.Popups;
 using System.ServiceModel;

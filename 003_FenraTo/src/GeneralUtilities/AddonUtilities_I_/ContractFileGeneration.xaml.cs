@@ -17,7 +17,6 @@ using Microsoft.Win32;
 using FenraTo.ReportDataProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.DuplexProxy;
-using FenraTo.Sockets;
 
 namespace FenraTo.GeneralUtilities.AddonUtilities_I_
 {
@@ -1419,7 +1418,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                 DupExchStatus.Add(new DuplexExchangeStatus { Exchange = lstFinalSettle[intCount].EXCHCODE, BookType = lstFinalSettle[intCount].GROUPCODE, Settlement = lstFinalSettle[intCount].VALLAN.ToString(), TotalRecords = 0 });
             }
             mClient = ServiceFactory.CreateUtilityServiceClient();
-            mClient.derivativescontractPDFCompleted += new EventHandler<derivativescontractPDFCompletedEventArgs>(mClient_derivativescontractPDFCompleted);
+            mClient.derivativescontractPDFCompleted += new EventHandler<FenraTo.UtilityServiceProxy.derivativescontractPDFCompletedEventArgs>(mClient_derivativescontractPDFCompleted);
             mClient.derivativescontractPDFAsync(lstFinalSettle, tcClientfilter, Convert.ToInt32(tnPrintbouncedcontract),
                                                         Convert.ToInt32(tnOnlyfailures),
                                                         Convert.ToInt32(lnDisp), true, tcScripfilter, lnPageOrientation, IsFontsize, lnFaxnumber, lnCaller, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, "", "", "");
@@ -1439,7 +1438,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         /// service. Status pushes arrive through loWebSrv_PdfStatusReceived until PDFCompleted
         /// unhooks them.
         /// </summary>
-        private void mClient_derivativescontractPDFCompleted(object sender, derivativescontractPDFCompletedEventArgs e)
+        private void mClient_derivativescontractPDFCompleted(object sender, FenraTo.UtilityServiceProxy.derivativescontractPDFCompletedEventArgs e)
         {
             IsLoading = false;
             loCntrctMast = new List<getContractClientMaster>();
@@ -1680,7 +1679,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                 mClient.GenerateContractCompleted -= new EventHandler<GenerateContractCompletedEventArgs>(mClient_GenerateContractCompleted);
                 mClient.GetDateRangeCompleted -= new EventHandler<GetDateRangeCompletedEventArgs>(mClient_GetDateRangeCompleted);
                 mClient.getDerSettCompleted -= new EventHandler<getDerSettCompletedEventArgs>(mClient_getDerSettCompleted);
-                mClient.derivativescontractPDFCompleted -= new EventHandler<derivativescontractPDFCompletedEventArgs>(mClient_derivativescontractPDFCompleted);
+                mClient.derivativescontractPDFCompleted -= new EventHandler<FenraTo.UtilityServiceProxy.derivativescontractPDFCompletedEventArgs>(mClient_derivativescontractPDFCompleted);
                 mClient = null;
             }
             if (mRepClient != null)

@@ -12,14 +12,12 @@ using System.IO;
 using AppControls;
 
 using ServerSerialization;
-using DeCompress;
+using Model;
 using FenraTo;
 using FenraTo.LDErrorWriter;
 using FenraTo.AddonProxy;
 using FenraTo.UtilityServiceProxy;
-using LDMain.BillingProxy;
 using FenraTo.GeneralUtilities;
-using LDMain.DataServiceProxy;
 
 using DevExpress.Xpf.Editors;
 
@@ -226,7 +224,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             }
         }
 
-        void loWebSrv_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        void loWebSrv_getClientlisttableCompleted(object sender, FenraTo.UtilityServiceProxy.getClientlisttableCompletedEventArgs e)
         {
             IsLoading = false;
 

@@ -1553,7 +1553,7 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
             MessageHelper.Show(e.Message);
             IsLoading = false;
         }
-        private void loWebSrv_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs Se)
+        private void loWebSrv_getSettlementmasterCompleted(object sender, FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs Se)
         {
             IsLoading = false;
             try

@@ -14,7 +14,6 @@ using System.Windows.Media;
 using AppControls;
 using FenraTo.UtilityServiceProxy;
 using FenraTo.SystemSupportProxy;
-using LDMain.AccountsServiceProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.Common;
 using FenraTo.Import;
@@ -1074,7 +1073,7 @@ namespace FenraTo.GeneralUtilities.Export
         /// Result[0] is parsed as a boolean right flag. It is kept in lOptionEnable so that the
         /// later borrowed-fund load can enable Save with it.
         /// </summary>
-        void MainReportProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void MainReportProxy_GetRolesDetailsCompleted(object sender, FenraTo.MainReportProxy.GetRolesDetailsCompletedEventArgs e)
         {
             this.MainReportProxy.GetRolesDetailsCompleted -= MainReportProxy_GetRolesDetailsCompleted;
             if (e.Error != null)

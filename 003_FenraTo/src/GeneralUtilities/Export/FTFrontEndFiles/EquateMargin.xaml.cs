@@ -1,4 +1,3 @@
-using AppConstants;
 using AppControls;
 using Model;
 using System.Collections.Generic;

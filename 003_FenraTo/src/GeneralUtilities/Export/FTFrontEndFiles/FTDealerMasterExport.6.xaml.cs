@@ -11,7 +11,6 @@ using System.Reflection;
 using System.Diagnostics;
 using AppControls;
 using FenraTo.DayToDayProxy;
-using LDReport = SolvoRa.Report;
 
 using DevExpress.Xpf.Editors.Popups;
 using DevExpress.Xpf.Editors.Settings;

@@ -4,12 +4,10 @@ using DevExpress.Data;
 using DevExpress.Xpf.Editors;
 
 using FenraTo.DayToDayProxy;
-using FenraTo.LDCommonProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.UtilityServiceProxy;
 using FenraTo.QueryDataProxy;
 
-using Helper;
 
 using Microsoft.Win32;
 
@@ -494,7 +492,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
             catch (Exception ex)
             { LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name); }
         }
-        void objQuanevo_getSettlementDetailsCompleted(object sender, getSettlementDetailsCompletedEventArgs e)
+        void objQuanevo_getSettlementDetailsCompleted(object sender, FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs e)
         {
             objQuanevo.getSettlementDetailsCompleted -= objQuanevo_getSettlementDetailsCompleted;
             try

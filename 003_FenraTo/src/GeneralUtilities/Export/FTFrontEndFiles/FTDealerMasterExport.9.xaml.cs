@@ -2,19 +2,8 @@ using System.Windows;
 using AppControls;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
-using LD.ClientLibrary.FrontEndControl.Export;
-using FenraTo.GeneralUtilities.Export.Common;
-using FenraTo.GeneralUtilities.Export.FrontEndLayer.ViewModel;
-using LDMain.Properties;
 using DevExpress.Xpf.Editors;
-using LD.ClientLibrary.FrontEndControl.Common;
-using LDMain.BalCreation;
 using System.Windows.Controls;
-using SolvoRa.FrontEndFiles.Balance_Creation;
-using LD.ClientLibrary.FrontEndControl.DetailedOrderBook;
-using static LD.ClientLibrary.FrontEndControl.Common.OrderCommonControl;
-using LDMain.BAL.DataContracts;
-using Localize = LDMain.MessagesNLocale;
 
 
 namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles

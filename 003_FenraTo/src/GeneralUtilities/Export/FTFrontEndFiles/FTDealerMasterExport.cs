@@ -5,19 +5,10 @@ using System.Windows;
 namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
 {
     using AppControls;
-    using PelriZa;
-    using PelriZa.FTFrontEnd;
     using System;
     using System.Windows.Controls;
     using System.IO;
-    using PelriZa.CustomerManagement;
-    using PelriZa.SalesBilling;
-    using Utilities;
     using System.Linq;
-    using PelriZa.CommonClasses;
-    using PelriZa.Utility;
-    using PelriZa.FTConfigure;
-    using Printing.DocumentBuilders;
 
 
     /// <summary>

@@ -13,11 +13,9 @@ using AppControls;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors.Validation;
 using System.Collections.Generic;
-using LDMain.GeneralReportWindow;
-using LD.Model;
+using Model;
 using TalteTra;
 using System.Windows.Controls.Primitives;
-using LDMain.LDValidationBase;
 using System.Data.OleDb;
 using FenraTo.DayToDayProxy;
 using System.IO.Compression;
@@ -26,12 +24,9 @@ using System.ServiceModel;
 
 
 using System.Security.Cryptography;
-using LDMain.LDEventAggregator;
 using DevExpress.Xpf.Printing;
-using AppControls.Preview;
 using DevExpress.Xpf.WindowsUI;
 using DevExpress.Xpf.Docking;
-using LDMain.LDDocumentViewer;
 using DevExpress.Xpf.DocumentViewer;
 using DevExpress.Xpf.Grid.HitInfo;
 using System.Windows.Controls;
@@ -39,7 +34,6 @@ using System.Windows;
 using DevExpress.Xpf.Grid;
 using DevExpress.XtraPrinting;
 using System.Management;
-using LDMain.ReportPreview;
 using DevExpress.Xpf.DocumentViewer;
 using FenraTo.DayToDayProxy;
 namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles

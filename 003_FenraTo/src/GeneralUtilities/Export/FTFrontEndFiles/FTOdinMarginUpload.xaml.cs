@@ -19,7 +19,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Helpers;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using LDCommonProcedures.Helperprocedures;
 using FenraTo;
 using FenraTo.DayToDayProxy;
 using FenraTo.iTradeProxy;
@@ -32,7 +31,6 @@ using FenraTo.ReportProgressDuplexProxy;
 using FenraTo.UtilityServiceProxy;
 using Model;
 using GridControl = DevExpress.Xpf.Grid.GridControl;
-using LDCommonProcedures.PeriodicityProcedures;
 
 namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
 {
@@ -2547,7 +2545,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
             
         }
 
-        private void _MainReportProxy_getSettlementmasterCompleted(object sender, getSettlementmasterCompletedEventArgs e)
+        private void _MainReportProxy_getSettlementmasterCompleted(object sender, FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs e)
         {
             _MainReportProxy.getSettlementmasterCompleted -= _MainReportProxy_getSettlementmasterCompleted;
             IsLoading = false;
