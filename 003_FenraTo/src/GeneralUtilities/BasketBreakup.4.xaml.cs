@@ -302,7 +302,7 @@ namespace FenraTo.GeneralUtilities
 				bool flag2 = exchSpanMarginSC2 == null;
 				if (!flag2)
 				{
-					OpenFileDialog openFileDialog = new OpenFileDialog();
+					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
@@ -347,7 +347,7 @@ namespace FenraTo.GeneralUtilities
 				bool flag = exchSpanMarginSC == null;
 				if (!flag)
 				{
-					OpenFileDialog openFileDialog = new OpenFileDialog();
+					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
@@ -386,7 +386,7 @@ namespace FenraTo.GeneralUtilities
 				bool flag2 = exchSpanMarginSC2 == null;
 				if (!flag2)
 				{
-					OpenFileDialog openFileDialog = new OpenFileDialog();
+					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
@@ -425,7 +425,7 @@ namespace FenraTo.GeneralUtilities
 				bool flag2 = exchSpanMarginSC2 == null;
 				if (!flag2)
 				{
-					OpenFileDialog openFileDialog = new OpenFileDialog();
+					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
@@ -464,7 +464,7 @@ namespace FenraTo.GeneralUtilities
 				bool flag2 = exchSpanMarginSC2 == null;
 				if (!flag2)
 				{
-					OpenFileDialog openFileDialog = new OpenFileDialog();
+					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";

@@ -71,7 +71,7 @@ namespace FenraTo.GeneralUtilities
             {
                 var objchkTrades = vwBasketBreakupPos.DataControl.SelectedItem as ExchSpanMarginSC;
                 if (objchkTrades == null) return;
-                var dlg = new OpenFileDialog();
+                var dlg = new Microsoft.Win32.OpenFileDialog();
                 var objUpload = new UploadControl();
                 dlg.Multiselect = false;
                 dlg.Filter = ".Dat (*.Dat)|*.Dat|All files (*.*)|*.*";
@@ -206,7 +206,7 @@ namespace FenraTo.GeneralUtilities
             {
                 var objchkTrades = vwBasketBreakupPos.DataControl.SelectedItem as ExchSpanMarginSC;
                 if (objchkTrades == null) return;
-                var dlg = new OpenFileDialog();
+                var dlg = new Microsoft.Win32.OpenFileDialog();
 
                 if (OptionName == "brImpindfile2424")
                 {
@@ -396,8 +396,8 @@ namespace FenraTo.GeneralUtilities
                 {
                     var lstZip = e.Result.ZipStream;
                     var result2 = MessageHelper.Show("Would you like to Download File ?", "File Download",
-                        MsgBoxBtnType.OKCancel);
-                    if (result2 == ErrorWindow.Result.OK)
+                        MsgBoxBtnType.OkCancel);
+                    if (result2 == ErrorWindow.Result.Ok)
                     {
                         var dlg = new SaveFileDialog
                         {

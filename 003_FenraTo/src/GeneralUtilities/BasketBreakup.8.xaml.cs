@@ -33,6 +33,31 @@ namespace FenraTo.GeneralUtilities
 {
     public partial class BasketBreakup : BaseControl
     {
+        #region Controls
+        // The controls InitializeComponent creates.
+        private DateEdit dtTransaction, dtxtEnd;
+        private SpinEdit spnSettle;
+        private CheckEdit chkTradeUpload;
+        private ActionControl btnbasic;
+        private TimeFlipper myTimer;
+        private DevExpress.Xpf.LayoutControl.LayoutItem layoutItem1, layoutItem4, lytmargin, lyTradeUpload, lyAucSett, lyBtns;
+        private DevExpress.Xpf.LayoutControl.LayoutGroup lyGrid1, lyGrid2;
+        private DevExpress.Xpf.LayoutControl.LayoutControl mainlayout;
+        private GridControl grdBasketBreakup, grdScripDet;
+        private EvraNex vwBasketBreakupPos, vwScripDet;
+        private GridColumn Select, gcDateIll, gcGROUPNAME, gcExchBook, gcGROUPCODE, gcOpration, gcBookType, gcISINCode,
+            gcSettlementNo, gcClientCodeMF, gcClientNameMF, gcFileType, gcPurchaseMargin, gcSaleMargin,
+            gcCModDate, gcFilePercSelection, gcFileSelectionBasket, gcSSO3FileName, gcSSO3FileName1,
+            gcSSO3FileName2, gcSSO3FileName3, gcDeliveryFileName, gcClientCode, gcClientName, gcMachineID,
+            gcSolvaza, gcApproved, gcVarHairCut, gcdtCloseOut, gcdtOpening, gcPickLTD, gcMarketDate,
+            gcResult, gcSampleFile;
+        private TextEditSettings txtTrans, txtModDate, txtApproved, txtVarHairCut;
+        private ComboBoxEditSettings cbFileType;
+        private ButtonEditSettings ctxtPercFileName, ctxtFileName, ctxtSSO3FileName, ctxtSSO3FileName1, ctxtSSO3FileName2,
+            ctxtSSO3FileName3, ctxtDeliveryFileName, ctxtgcClientCode;
+        private DevExpress.Xpf.Editors.ButtonInfo ButtonInfo;
+        #endregion
+
         #region InitializeComponent
         /// <summary>
         /// Builds the whole screen in code: a header row of date, search, upload and settlement

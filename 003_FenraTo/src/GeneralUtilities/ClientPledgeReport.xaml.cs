@@ -96,7 +96,7 @@ namespace FenraTo.GeneralUtilities
             GridColumnCreator();
             _CurrActionControl = navCrud;
             // OK stays disabled until a report callback enables it again.
-            navCrud.EnableButton(ButtonType.OK, false);
+            navCrud.EnableButton(ButtonType.Ok, false);
         }
         void dtStartCreationDate_Validate(object sender, DevExpress.Xpf.Editors.ValidationEventArgs e)
         {
@@ -285,7 +285,7 @@ namespace FenraTo.GeneralUtilities
         /// </summary>
         bool CommandSaveSetting()
         {
-            ErrorWindow.Result tobjResult = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.SaveSetting, "");
+            ErrorWindow.Result tobjResult = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.OkCancel, "");
 
             if (tobjResult == ErrorWindow.Result.Ok)
             {
@@ -546,8 +546,8 @@ namespace FenraTo.GeneralUtilities
                             writer.Write(lotmpStream);
                             writer.Close();
 
-                            ErrorWindow.Result _loOpt = MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.OpenFile);
-                            if (_loOpt == ErrorWindow.Result.OpenFile)
+                            ErrorWindow.Result _loOpt = MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.OkOpen);
+                            if (_loOpt == ErrorWindow.Result.Open)
                                 DeCompressor.UnZipFileOpen(saveFile.FileName);
                         }
                     }
@@ -663,7 +663,7 @@ namespace FenraTo.GeneralUtilities
             IsLoading = false;
             tcExxportfile = e.tcExportfile;
             tczipfile = e.tczipfile;
-            navCrud.EnableButton(ButtonType.OK, true);
+            navCrud.EnableButton(ButtonType.Ok, true);
             try
             {
                 // Dat File skips row decoding and only offers the raw zip for download.
@@ -687,8 +687,8 @@ namespace FenraTo.GeneralUtilities
                                 var writer = new BinaryWriter(saveFile.OpenFile());
                                 writer.Write(Stream);
                                 writer.Close();
-                                ErrorWindow.Result tobjResult = MessageHelper.Show("File Saved Successfully", "File Saved", MsgBoxBtnType.OpenFile);
-                                if (tobjResult == ErrorWindow.Result.OpenFile)
+                                ErrorWindow.Result tobjResult = MessageHelper.Show("File Saved Successfully", "File Saved", MsgBoxBtnType.OkOpen);
+                                if (tobjResult == ErrorWindow.Result.Open)
                                     DeCompressor.UnZipFileOpen(saveFile.FileName);
                             }
                         }
@@ -840,7 +840,7 @@ namespace FenraTo.GeneralUtilities
             IsLoading = false;
             tcExxportfile = e.tcExportfile;
             tczipfile = e.tczipfile;
-            navCrud.EnableButton(ButtonType.OK, true);
+            navCrud.EnableButton(ButtonType.Ok, true);
             try
             {
                 IsLoading = false;
@@ -970,8 +970,8 @@ namespace FenraTo.GeneralUtilities
         void DownloadEngine_DownloadFileCompleted(string DownloadFile)
         {
             IsLoading = false;
-            var msg = MessageHelper.Show("File Downloaded Successfully", "Export Completed",MsgBoxBtnType.OpenFile);
-            if (msg == ErrorWindow.Result.OpenFile)
+            var msg = MessageHelper.Show("File Downloaded Successfully", "Export Completed",MsgBoxBtnType.OkOpen);
+            if (msg == ErrorWindow.Result.Open)
                 DeCompressor.UnZipFileOpen(DownloadFile);
         }
 

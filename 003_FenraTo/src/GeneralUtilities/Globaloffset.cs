@@ -1530,7 +1530,7 @@ namespace FenraTo.GeneralUtilities
                 else
                 {
                     ErrorWindow.Result lvResult = MessageHelper.Show("Record " + lcAction + " Successfully.", "HRT Entry Details");
-                    if (lvResult == ErrorWindow.Result.OK)
+                    if (lvResult == ErrorWindow.Result.Ok)
                     {
                         if (str.ToUpperInvariant() == "UPDATE")
                         {
@@ -1575,7 +1575,7 @@ namespace FenraTo.GeneralUtilities
                 else
                 {
                     ErrorWindow.Result lvResult = MessageHelper.Show("Record " + lcAction + " Successfully.", "Global Offset Dr-Cr Parameters");
-                    if (lvResult == ErrorWindow.Result.OK)
+                    if (lvResult == ErrorWindow.Result.Ok)
                     {
                         if (str.ToUpperInvariant() == "UPDATE")
                         {

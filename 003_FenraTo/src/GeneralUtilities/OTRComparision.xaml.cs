@@ -31,7 +31,7 @@ namespace FenraTo.GeneralUtilities
         private string lcSettleDate = string.Empty;
         private string lcFirstHeaderLine = string.Empty;
 
-        private OpenFileDialog objOFD = null;
+        private Microsoft.Win32.OpenFileDialog objOFD = null;
         private string OptionName = string.Empty;
 
         private string lcBooktype = string.Empty;
@@ -404,7 +404,7 @@ namespace FenraTo.GeneralUtilities
         {
             lcFileNm = string.Empty;
             lcExchFle = string.Empty;
-            objOFD = new OpenFileDialog();
+            objOFD = new Microsoft.Win32.OpenFileDialog();
             objOFD.Multiselect = false;
             objOFD.Filter = "All files (*.*)|*.*";
             if (objOFD.ShowDialog() == true)
@@ -421,7 +421,7 @@ namespace FenraTo.GeneralUtilities
         {
             lcFileNm = string.Empty;
             lcLDFile = string.Empty;
-            objOFD = new OpenFileDialog();
+            objOFD = new Microsoft.Win32.OpenFileDialog();
             objOFD.Multiselect = false;
             objOFD.Filter = "All files (*.*)|*.*";
             if (objOFD.ShowDialog() == true)

@@ -731,8 +731,8 @@ namespace FenraTo.GeneralUtilities
                             BinaryWriter writer = new BinaryWriter(objDialog.OpenFile());
                             writer.Write(e.loOutFile.ZipStream);
                             writer.Close();
-                            ErrorWindow.Result lcResult = AppControls.MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.OK);
-                            if (lcResult == ErrorWindow.Result.OK)
+                            ErrorWindow.Result lcResult = AppControls.MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.Ok);
+                            if (lcResult == ErrorWindow.Result.Ok)
                                 DeCompressor.UnZipFileOpen(objDialog.FileName);
                         }
                         objDialog = null;

@@ -24,7 +24,7 @@ namespace FenraTo.GeneralUtilities
         MasterProxy.MasterServiceClient objMaster = null;
         QuanevoDataServiceClient loqwry = null;
         Model.rmschildcat rmschild = new Model.rmschildcat();
-        OpenFileDialog objDialog = new OpenFileDialog();
+        Microsoft.Win32.OpenFileDialog objDialog = new Microsoft.Win32.OpenFileDialog();
         Uploader UploadVar = null;
         Model.dealerranking vparam = new Model.dealerranking();
         SearchBox msearchBox = new SearchBox();
@@ -206,7 +206,7 @@ namespace FenraTo.GeneralUtilities
             // download.
             if (!string.IsNullOrWhiteSpace(e.tcdealerfile.ZipName))
             {
-                ErrorWindow.Result Result = MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.OKCancel);
+                ErrorWindow.Result Result = MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.OkCancel);
                 try
                 {
                     DownloadEngine de = new DownloadEngine();

@@ -336,7 +336,7 @@ namespace FenraTo.GeneralUtilities
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 // On failure the counters are blanked so stale totals are not shown beside a
                 // partial grid.
                 txtPendingRequest.Content = txtCompleted.Content = txtTotal.Content = "";

@@ -88,7 +88,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
                                     strmWriter.Write(e.tcOutputfile.ZipStream);
                                     strmWriter.Close();
                                     ErrorWindow.Result result = MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.Ok);
-                                    if (result == ErrorWindow.Result.OK)
+                                    if (result == ErrorWindow.Result.Ok)
                                         DeCompressor.UnZipFileOpen(dlg.FileName);
                                 }
                             }
@@ -186,7 +186,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
                             strmWriter.Write(e.Result[0].ZipStream);
                             strmWriter.Close();
                             ErrorWindow.Result result = MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.Ok);
-                            if (result == ErrorWindow.Result.OK)
+                            if (result == ErrorWindow.Result.Ok)
                                 DeCompressor.UnZipFileOpen(dlg.FileName);
                         }
                     }
@@ -326,7 +326,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
                         objoffset.inignoreexchange =(nchkIncludeExch.IsChecked.Value == true) ? 1 : 0;
                         System.Collections.Generic.List<Model.OffDeCrExeParm>  objlistoffset = new List<Model.OffDeCrExeParm>();
                         objlistoffset.Add(objoffset);
-                        mClient = FenraTo.AddonProxy.ServiceFactory.CreateAddonServiceClient();
+                        mClient = ServiceFactory.CreateAddonServiceClient();
                         if (OptionTyp.Equals("brAddonUtili1239") || OptionTyp.Equals("braddonpart21935"))
                         {
                             mClient.OffsetdrcrexeprCompleted += new EventHandler<OffsetdrcrexeprCompletedEventArgs>(mClient_OffsetdrcrexeprCompleted);
@@ -442,7 +442,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
 
         private void FillViewData()
         {
-            mClient = FenraTo.AddonProxy.ServiceFactory.CreateAddonServiceClient();
+            mClient = ServiceFactory.CreateAddonServiceClient();
             mClient.GetOffSetDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetOffSetDetailsCompletedEventArgs>(mClient_GetOffSetDetailsCompleted);
             mClient.GetOffSetDetailsAsync(OptionTyp, null);
             base.IsLoading = true;
@@ -452,7 +452,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
         {
             System.Collections.Generic.List<AppControls.tbllds> lstTb = new List<tbllds>();    
             lstTb.Add(new tbllds { STr1 = "Ok", STr2 = "Alt + O", STr3 = "Ok Click", STr4 = OptionTyp.Equals("brAddonUtili2429") ? string.Empty : "OFFSETDEBITCREDIT" });
-            AppControls.ShortcutKeyInfo.FillGrid(lstTb, false);
+            ShortcutKeyInfo.FillGrid(lstTb, false);
         }
 
         private bool InfoClick()
@@ -518,7 +518,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
                     objoffset.RowId = item.NROWNUMBER;
                     objlistoffset.Add(objoffset);
                 }
-                mClient = FenraTo.AddonProxy.ServiceFactory.CreateAddonServiceClient();
+                mClient = ServiceFactory.CreateAddonServiceClient();
                 mClient.OffsetdrcrexeprCompleted += new EventHandler<FenraTo.AddonProxy.OffsetdrcrexeprCompletedEventArgs>(mClient_OffsetdrcrexeprCompleted);
                 mClient.OffsetdrcrexeprAsync(objlistoffset, "Bulk");
             }
@@ -594,7 +594,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
             }
             else if (!string.IsNullOrEmpty(ctxtOffsetac.Text))
             {
-                mClient = FenraTo.AddonProxy.ServiceFactory.CreateAddonServiceClient();
+                mClient = ServiceFactory.CreateAddonServiceClient();
                 string Condition = string.Empty;
                 mClient.ClientDatatableCompleted += new EventHandler<FenraTo.AddonProxy.ClientDatatableCompletedEventArgs>(mClient_ClientDatatableCompleted);
                 mClient.ClientDatatableAsync(ctxtOffsetac.Text, Condition, "offsetAc");
@@ -761,7 +761,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
             if (dttrstor != dtxtSecupto.DateTime)
             {
                 dttrstor = dtxtSecupto.DateTime;
-                mMainRep = FenraTo.MainReportProxy.ServiceFactory.CreateMainReportsClient(); 
+                mMainRep = ServiceFactory.CreateMainReportsClient(); 
                 base.IsLoading = true;
                 mMainRep.getTransactionDetailsCompleted += new EventHandler<getTransactionDetailsCompletedEventArgs>(mMainRep_getTransactionDetailsCompleted);
                 mMainRep.getTransactionDetailsAsync(dtxtSecupto.DateTime, OptionTyp, null);
@@ -888,7 +888,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
 
         private void Offsetsearch_RadioButtonChecked(object sender, EventArgs e)
         {
-            mClient = FenraTo.AddonProxy.ServiceFactory.CreateAddonServiceClient();
+            mClient = ServiceFactory.CreateAddonServiceClient();
             string Condition = string.Empty;
             Offsetsearch.RadioButtonChecked += new EventHandler(Offsetsearch_RadioButtonChecked);
             OffsetAcGridColumnGenerator();

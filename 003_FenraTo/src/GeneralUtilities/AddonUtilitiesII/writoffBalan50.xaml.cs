@@ -142,8 +142,8 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesII
                     {
                         if (e.OutputDatFile.ZipName != null)
                         {
-                            ErrorWindow.Result mResult = MessageHelper.Show("Would you like to download the file ?", "Download File", MsgBoxBtnType.MSGYESNO);
-                            if (mResult == ErrorWindow.Result.MSG_YES)
+                            ErrorWindow.Result mResult = MessageHelper.Show("Would you like to download the file ?", "Download File", MsgBoxBtnType.YesNo);
+                            if (mResult == ErrorWindow.Result.Yes)
                             {
                                 try
                                 {
@@ -157,8 +157,8 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesII
                                         BinaryWriter writer = new BinaryWriter(saveDlg.OpenFile());
                                         writer.Write(e.OutputDatFile.ZipStream);
                                         writer.Close();
-                                        ErrorWindow.Result result = MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.MSGOK);
-                                        if (result == ErrorWindow.Result.MSG_FOLDER)
+                                        ErrorWindow.Result result = MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.OkOpen);
+                                        if (result == ErrorWindow.Result.Open)
                                             DeCompressor.UnZipFileOpen(saveDlg.FileName);
 
                                         //your Logic (i.e UI operation) should be executed in the context of the main UI thread

@@ -21,7 +21,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
         private string lcIntersetRatefile = string.Empty;
         private UtilityServiceClient lodata = null;
         private AddonServiceClient mAddonProxy = null;
-        private OpenFileDialog objDialog = new OpenFileDialog();
+        private Microsoft.Win32.OpenFileDialog objDialog = new Microsoft.Win32.OpenFileDialog();
         private Uploader UploadVar = null;
         App app = ((App)(Application.Current));
         private bool lOptionEnable = false;
@@ -67,7 +67,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                 // Convert.ToBoolean on the first item throws if that item is not a recognisable
                 // boolean value.
                 lOptionEnable = System.Convert.ToBoolean(e.Result[0]);
-                btnbasic.EnableButton(ButtonType.IMPORT, System.Convert.ToBoolean(e.Result[0]));
+                btnbasic.EnableButton(ButtonType.Import, System.Convert.ToBoolean(e.Result[0]));
                 if (!System.Convert.ToBoolean(e.Result[0]))
                 {
                     MessageHelper.Show("You do not have rights to access this option");
@@ -131,7 +131,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                     MessageHelper.Show("Please Select file to Import");
                     // Restores Import to the user's right, not to true, so a user without rights
                     // stays blocked.
-                    btnbasic.EnableButton(ButtonType.IMPORT, lOptionEnable);
+                    btnbasic.EnableButton(ButtonType.Import, lOptionEnable);
                     return;
                 }
                 StartLoadingPanel("Updating Data");
@@ -151,7 +151,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             catch (Exception lex_Error)
             {
                 EnableDisable(true);
-                btnbasic.EnableButton(ButtonType.IMPORT, lOptionEnable);
+                btnbasic.EnableButton(ButtonType.Import, lOptionEnable);
                 prgrBar.Visibility = Visibility.Collapsed;
                 IsLoading = false;
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(lex_Error.Message, lex_Error.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
@@ -185,7 +185,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
         {
             try
             {
-                btnbasic.EnableButton(ButtonType.IMPORT, lOptionEnable);
+                btnbasic.EnableButton(ButtonType.Import, lOptionEnable);
                 btnPath.IsEnabled = true;
             }
             catch (Exception lex_Upload)
@@ -230,7 +230,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
         {
             if (e.ItemInfo.State.ToString() == "Uploaded")
             {
-                btnbasic.EnableButton(ButtonType.IMPORT, lOptionEnable);
+                btnbasic.EnableButton(ButtonType.Import, lOptionEnable);
                 btnPath.IsEnabled = true;
             }
         }

@@ -134,7 +134,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -156,7 +156,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
 
         }
@@ -257,7 +257,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             {
                 // The success message appears before the save dialog. Cancelling the dialog
                 // afterwards downloads nothing.
-                ErrorWindow.Result loResult = AppControls.MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.ICONE);
+                ErrorWindow.Result loResult = AppControls.MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.Ok);
                 try
                 {
                     DownloadEngine = new DownloadEngine();
@@ -295,8 +295,8 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             // Detached so a new DownloadEngine per export never keeps old handlers attached.
             DownloadEngine.DownloadFileCompleted -= new DownloadEngine.DownloadCompleted(DownloadEngine_DownloadFileCompleted);
             IsLoading = false;
-            ErrorWindow.Result loResult = AppControls.MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.YESNO);
-            if (loResult == ErrorWindow.Result.YES)
+            ErrorWindow.Result loResult = AppControls.MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.YesNo);
+            if (loResult == ErrorWindow.Result.Yes)
             {
                 // The zip is opened only when the user answers Yes.
                 DeCompressor.UnZipFileOpen(DownloadFile);
@@ -378,8 +378,8 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                     #endregion
                     if (OptionName == "brImpindfile2955")
                     {
-                        ErrorWindow.Result Response = AppControls.MessageHelper.Show("Do you want to Save record ?", "Save Record ", MsgBoxBtnType.YESNO);
-                        if (Response == ErrorWindow.Result.YES)
+                        ErrorWindow.Result Response = AppControls.MessageHelper.Show("Do you want to Save record ?", "Save Record ", MsgBoxBtnType.YesNo);
+                        if (Response == ErrorWindow.Result.Yes)
                         {
 
                             rmschildcat obj = new rmschildcat();
@@ -389,7 +389,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                             IsLoading = true;
                             objMaster = ServiceFactory.CreateMasterClient();
                             objMaster.setrmschildcatCompleted += new EventHandler<MasterProxy.setrmschildcatCompletedEventArgs>(objMaster_setrmschildcatCompleted);
-                            objMaster.setrmschildcatAsync(obj);
+                            objMaster.setrmschildcatAsync(obj, "");
                         }
                     }
                     else
@@ -477,7 +477,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 IsLoading = false;
             }
         }
@@ -493,13 +493,13 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                 if (DeCompressor.ErrorHandle(e.Error) && !string.IsNullOrWhiteSpace(e.Result.Substring(0, 3)) && e.Result.Substring(0, 3) == "99~")
                 {
                     AppControls.MessageHelper.Show("Saved Successfully");
-                    btnbasic.EnableButton(ButtonType.INFO, true);
+                    btnbasic.EnableButton(ButtonType.Info, true);
                 }
 
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -517,7 +517,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

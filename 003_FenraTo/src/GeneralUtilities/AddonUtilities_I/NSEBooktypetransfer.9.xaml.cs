@@ -45,7 +45,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                         {
                             // e.Result is already known to be "true" here, so Convert.ToBoolean
                             // always yields true in this branch.
-                            actCtrl.EnableButton(ButtonType.OkButton, Convert.ToBoolean(e.Result));
+                            actCtrl.EnableButton(ButtonType.Ok, Convert.ToBoolean(e.Result));
                         }
                         else if (OptionName == "brImpindfile2878" || OptionName == "brAddonUtili2438" ||
                                     OptionName == "braddon32986" || OptionName == "brImpindfile2818" || OptionName == "brImpindfile2902" ||
@@ -55,7 +55,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                             // Options in this group run through the Save button of btnbasic rather
                             // than OK. The list has to match the one in the denied branch, or an
                             // option could be enabled here and left untouched on refusal.
-                            btnbasic.EnableButton(ButtonType.SaveButton, true);
+                            btnbasic.EnableButton(ButtonType.Save, true);
                         }
                         else
                             chkAutoTrade.IsEnabled = true;
@@ -66,14 +66,14 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                            OptionName == "brSystemSupp2608" || OptionName == "braddon32807" ||
                              OptionName == "brSEBIInspec2641" || OptionName == "brSEBIInspec2993")
                         {
-                            actCtrl.EnableButton(ButtonType.OkButton, false);
+                            actCtrl.EnableButton(ButtonType.Ok, false);
                         }
                         else if (OptionName == "brImpindfile2878" || OptionName == "brAddonUtili2438" ||
                                       OptionName == "braddon32986" || OptionName == "brImpindfile2818" || OptionName == "brImpindfile2902" ||
                                        OptionName == "brImpindfile2916" || OptionName == "brPersonalAd2877" || OptionName == "brImpindfile2901" ||
                                        OptionName == "braddon32987" || OptionName == "braddon32951" || OptionName == "braddon33002" || OptionName == "brImpindfile2926")
                         {
-                            btnbasic.EnableButton(ButtonType.SaveButton, false);
+                            btnbasic.EnableButton(ButtonType.Save, false);
                         }
                         else
                             chkAutoTrade.IsEnabled = false;
@@ -375,7 +375,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             {
                 // Errors thrown while binding are only written to the error log, and the user is
                 // not shown any message.
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 

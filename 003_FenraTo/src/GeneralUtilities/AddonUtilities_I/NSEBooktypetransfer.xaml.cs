@@ -17,6 +17,10 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
         /// </summary>
         public event EventHandler<UploadItemEventArgs> UploadedSuccessfully;
         /// <summary>
+        /// Optional handler UploadProgressBar_FileUploadCompleted passes a finished upload to.
+        /// </summary>
+        EventHandler<UploadItemEventArgs> mfh = null;
+        /// <summary>
         /// Starts at zero until a settlement is chosen.
         /// </summary>
         int lnsettlement = 0;

@@ -93,7 +93,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                         // then opens whatever button the user presses, because the result of this
                         // Show is not checked, unlike the BSE handler.
                         byte[] zipBytes = lstContainer[2].ListItem;
-                        MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.OK);
+                        MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.Ok);
                         try
                         {
                             SaveFileDialog saveDialog = new SaveFileDialog();
@@ -554,7 +554,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                     {
                         byte[] zipBytes = lstContainer[1].ListItem;
                         // The save dialog opens only if the message box returns OK.
-                        if (MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.OK) == AppControls.ErrorWindow.Result.OK)
+                        if (MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.Ok) == AppControls.ErrorWindow.Result.Ok)
                         {
                             try
                             {

@@ -126,7 +126,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                 MessageHelper.Show(e.Error);
 
             else if (e.Result != null && e.Result.Count > 0)
-                crud.EnableButton(ButtonType.SAVE, System.Convert.ToBoolean(e.Result[0]));
+                crud.EnableButton(ButtonType.Save, System.Convert.ToBoolean(e.Result[0]));
         }
         #endregion
 

@@ -209,7 +209,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                 leDpDetails.IsEnabled = true;
                 btnbasic.EnableButton(ButtonType.Import, true);
                 IsLoading = false;
-                EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -226,7 +226,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             }
             catch (Exception loEX)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(loEX.Message, loEX.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEX.Message, loEX.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 IsLoading = false;
 
             }
@@ -295,7 +295,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             }
             catch (Exception loEx)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
         }
@@ -345,7 +345,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             }
             catch (Exception loEx)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -450,7 +450,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                 }
                 catch (Exception ex)
                 {
-                    EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                    LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 }
             }
 
@@ -474,7 +474,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             }
             catch (Exception loEx)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -489,7 +489,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             }
             catch (Exception loEx)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(loEx.Message, loEx.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         public event EventHandler<UploadItemEventArgs> UploadedSuccessfully;

@@ -41,7 +41,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         DuplexServiceClient loWebSrv = null;
         App app = (App)Application.Current;
         DownloadEngine DownloadEngine = null;
-        OpenFileDialog diag = null;
+        Microsoft.Win32.OpenFileDialog diag = null;
         SaveFileDialog fileDialog = null;
         List<getSettlementMaster> lstSettlement = new List<getSettlementMaster>();
         List<getSettlementMaster> lstFinalSettle = null;
@@ -301,7 +301,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             Stream s = null;
             try
             {
-                diag = new OpenFileDialog();
+                diag = new Microsoft.Win32.OpenFileDialog();
                 diag.Multiselect = false;
                 diag.Filter = "All files (*.*)|*.*";
                 if (diag.ShowDialog() == true)
@@ -1203,7 +1203,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                 }
             }
             var boolResult = MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed");
-            if (boolResult == AppControls.ErrorWindow.Result.OK)
+            if (boolResult == AppControls.ErrorWindow.Result.Ok)
             {
                 try
                 {
@@ -1299,7 +1299,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             {
                 IsLoading = false;
                 var boolResult = MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed");
-                if (boolResult == AppControls.ErrorWindow.Result.OK)
+                if (boolResult == AppControls.ErrorWindow.Result.Ok)
                 {
                     try
                     {
@@ -1474,7 +1474,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             {
                 // e.Result[0] is used as the file name as is, with no extension added.
                 var boolResult = MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed");
-                if (boolResult == AppControls.ErrorWindow.Result.OK)
+                if (boolResult == AppControls.ErrorWindow.Result.Ok)
                 {
                     try
                     {

@@ -192,7 +192,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             {
                 ImportExchTurnoverSC sellItem = vwImportExch.DataControl.SelectedItem as ImportExchTurnoverSC;
                 if (sellItem == null) return;
-                OpenFileDialog ofdExchImp = new OpenFileDialog();
+                Microsoft.Win32.OpenFileDialog ofdExchImp = new Microsoft.Win32.OpenFileDialog();
                 UploadControl uploadControl = new UploadControl();
                 ofdExchImp.Filter = "(*.*)|*.*";
                 ofdExchImp.Multiselect = false;

@@ -599,7 +599,7 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
                     if (msSpan.EXCHCODE == ccboExchange.Text)
                         operation = msSpan.OPERATION.ToString();
                 }
-                var objUploader = new OpenFileDialog();
+                var objUploader = new Microsoft.Win32.OpenFileDialog();
                 var UploadProgressBar = new UploadControl();
                 objUploader.Filter = "(*.*)|*.*";
                 objUploader.Multiselect = false;
@@ -660,7 +660,7 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
                     // and "Listed Issue Size". Any other code reads a tab-separated text file.
                     if (operation == "N")
                     {
-                        var fileDialog = new OpenFileDialog();
+                        var fileDialog = new Microsoft.Win32.OpenFileDialog();
                         var UploadProgressBar = new UploadControl();
                         fileDialog.Filter = "(*.*)|*.*";
                         fileDialog.Multiselect = false;
@@ -729,7 +729,7 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
                     }
                     else
                     {
-                        var fileDialog = new OpenFileDialog
+                        var fileDialog = new Microsoft.Win32.OpenFileDialog
                         {
                             Filter = "(*.*)|*.*",
                             Multiselect = false
@@ -853,7 +853,7 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
             }
             else if (OptionName == "brAddonUtili1584")
             {
-                var objUploader = new OpenFileDialog();
+                var objUploader = new Microsoft.Win32.OpenFileDialog();
                 var UploadProgressBar = new UploadControl();
                 objUploader.Filter = "(*.*)|*.*";
                 objUploader.Multiselect = false;
@@ -1501,7 +1501,7 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
                                 b.Write(lcCCFile);
                                 b.Close();
                                 b = null;
-                                MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.OkOnly);
+                                MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.Ok);
 
                             }
                             objLoad = null;

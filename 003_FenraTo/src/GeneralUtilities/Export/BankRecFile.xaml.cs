@@ -55,7 +55,7 @@ namespace FenraTo.GeneralUtilities.Export
         List<BankRecFileSC> mList = new List<BankRecFileSC>();
         List<ScReciptImport> _SCReceipttImport = new List<ScReciptImport>();
         SearchBox grdcolumnGenerate = null;
-        OpenFileDialog objDialog = null;
+        Microsoft.Win32.OpenFileDialog objDialog = null;
         UploadControl UploadVar1 = null;
         List<tbllds> lstShortcutInfo = null;
         bool IsRefresh = false;
@@ -196,7 +196,7 @@ namespace FenraTo.GeneralUtilities.Export
         /// </summary>
         bool OkClick()
         {
-            objDialog = new OpenFileDialog();
+            objDialog = new Microsoft.Win32.OpenFileDialog();
             UploadVar1 = new UploadControl();
             objDialog.Filter = "(*.*)|*.*";
             objDialog.Multiselect = false;
@@ -451,7 +451,7 @@ namespace FenraTo.GeneralUtilities.Export
                             StreamWriter writer = new StreamWriter(dialog.OpenFile());
                             writer.Write(reader.ReadToEnd());
                             writer.Close();
-                            AppControls.ErrorWindow.Result _Downloaded = AppControls.MessageHelper.Show("File Downloaded Successfully", "Message", AppControls.MsgBoxBtnType.OK);
+                            AppControls.ErrorWindow.Result _Downloaded = AppControls.MessageHelper.Show("File Downloaded Successfully", "Message", AppControls.MsgBoxBtnType.Ok);
                             if (_Downloaded == AppControls.ErrorWindow.Result.Open)
                                 DeCompressor.UnZipFileOpen(dialog.FileName);
                         }

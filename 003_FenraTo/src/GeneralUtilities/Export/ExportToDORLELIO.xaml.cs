@@ -448,7 +448,7 @@ namespace FenraTo.GeneralUtilities.Export
                             writer.Close();
 
                             AppControls.ErrorWindow.Result res = AppControls.MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.OkCancel);
-                            if (res == AppControls.ErrorWindow.Result.OK)
+                            if (res == AppControls.ErrorWindow.Result.Ok)
                                 DeCompressor.UnZipFileOpen(objSFD.FileName);
                         }
                     }
@@ -909,7 +909,7 @@ namespace FenraTo.GeneralUtilities.Export
                                 writer.Close();
 
                                 AppControls.ErrorWindow.Result res = AppControls.MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.OkCancel);
-                                if (res == AppControls.ErrorWindow.Result.OK)
+                                if (res == AppControls.ErrorWindow.Result.Ok)
                                     DeCompressor.UnZipFileOpen(objSFD.FileName);
                                 navCrud.EnableButton(ButtonType.Export, false);
                             }
@@ -954,7 +954,7 @@ namespace FenraTo.GeneralUtilities.Export
                                 writer.Close();
 
                                 AppControls.ErrorWindow.Result res = AppControls.MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.OkCancel);
-                                if (res == AppControls.ErrorWindow.Result.OK)
+                                if (res == AppControls.ErrorWindow.Result.Ok)
                                     DeCompressor.UnZipFileOpen(objSFD.FileName);
                             }
                         }

@@ -130,9 +130,9 @@ namespace FenraTo.GeneralUtilities.Export
             // Save stays disabled from here on. Only a Cancel answer or a successful save ("99")
             // turns it back on, so a confirmed save cannot be sent twice while the first is
             // pending.
-            ActControl.EnableButton(ButtonType.SAVE, false);
-            ErrorWindow.Result lnResult = MessageHelper.Show("Do you want to Save ?", "Save", AppControls.MsgBoxBtnType.OKCancel);
-            if (lnResult is ErrorWindow.Result && lnResult == ErrorWindow.Result.OK)
+            ActControl.EnableButton(ButtonType.Save, false);
+            ErrorWindow.Result lnResult = MessageHelper.Show("Do you want to Save ?", "Save", AppControls.MsgBoxBtnType.OkCancel);
+            if (lnResult is ErrorWindow.Result && lnResult == ErrorWindow.Result.Ok)
             {
 
                 // Blank fields count as 0, so an empty position passes the check; every other
@@ -223,7 +223,7 @@ namespace FenraTo.GeneralUtilities.Export
                 chkGlobalSett.IsEnabled = true;
                 leBank.IsEnabled = true;
                 leBranch.IsEnabled = true;
-                ActControl.EnableButton(ButtonType.SAVE, true);
+                ActControl.EnableButton(ButtonType.Save, true);
             }
             return true;
         }
@@ -527,7 +527,7 @@ namespace FenraTo.GeneralUtilities.Export
                     leBank.IsEnabled = true;
                     leBranch.IsEnabled = true;
                     chkGlobalSett.IsEnabled = true;
-                    ActControl.EnableButton(ButtonType.SAVE, true);
+                    ActControl.EnableButton(ButtonType.Save, true);
                     ActControl.EnableButton(ButtonType.Edit, false);
                 }
             }
@@ -547,7 +547,7 @@ namespace FenraTo.GeneralUtilities.Export
 
                 if (lstMain != null)
                 {
-                    ActControl.EnableButton(ButtonType.SAVE, false);
+                    ActControl.EnableButton(ButtonType.Save, false);
                     ActControl.EnableButton(ButtonType.Edit, true);
                     if (lstMain.Count > 0)
                     {

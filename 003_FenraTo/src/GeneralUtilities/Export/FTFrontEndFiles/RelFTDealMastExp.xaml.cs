@@ -411,8 +411,8 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
 
                 if (byteResult != null)
                 {
-                    var ldrResult = AppControls.MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", AppControls.MsgBoxBtnType.OK);
-                    if (ldrResult == AppControls.ErrorWindow.Result.OK)
+                    var ldrResult = AppControls.MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", AppControls.MsgBoxBtnType.Ok);
+                    if (ldrResult == AppControls.ErrorWindow.Result.Ok)
                     {
                         try
                         {
@@ -434,7 +434,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                                 writer.Close();
                                 // On this prompt, Cancel is the choice that extracts and opens the
                                 // saved file; OK just closes it.
-                                var ldres = AppControls.MessageHelper.Show("Files saved successfully", "Saved Completed", AppControls.MsgBoxBtnType.OKCancel);
+                                var ldres = AppControls.MessageHelper.Show("Files saved successfully", "Saved Completed", AppControls.MsgBoxBtnType.OkCancel);
                                 if (ldres == AppControls.ErrorWindow.Result.Cancel)
                                     DeCompressor.UnZipFileOpen((objSFD.FileName));
                             }

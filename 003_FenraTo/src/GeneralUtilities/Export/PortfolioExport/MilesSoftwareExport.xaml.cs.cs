@@ -214,7 +214,7 @@ namespace FenraTo.GeneralUtilities.Export.PortfolioExport
         /// </summary>
         private bool CommandExport()
         {
-            var rlo = MessageHelper.Show("Would you like to Download File ?", "File Download", MsgBoxBtnType.BtnYesNo);
+            var rlo = MessageHelper.Show("Would you like to Download File ?", "File Download", MsgBoxBtnType.YesNo);
             if (rlo == ErrorWindow.Result.Yes)
             {
                 objSFD = new SaveFileDialog();
@@ -229,7 +229,7 @@ namespace FenraTo.GeneralUtilities.Export.PortfolioExport
                     BinaryWriter bw = new BinaryWriter(objSFD.OpenFile());
                     bw.Write(_FileExport.ZipStream);
                     bw.Close();
-                    var rlo1 = MessageHelper.Show("File Saved Successfully", "File Saved", MsgBoxBtnType.BtnOk);
+                    var rlo1 = MessageHelper.Show("File Saved Successfully", "File Saved", MsgBoxBtnType.Ok);
                     if (rlo1 == ErrorWindow.Result.Ok)
                         DeCompressor.UnZipFileOpen(objSFD.FileName);
                 }
