@@ -932,7 +932,7 @@ namespace FenraTo.GeneralUtilities
             {
 
                 IsLoading = false;
-                FenraTo.ReportProgressDuplexProxy.ReportStatusByre lcStatus = e.ReportStatusn;
+                Model.ReportStatusByre lcStatus = e.ReportStatusn;
 
                 
                 // The cast throws if the payload is not a List<ReportStatus>. The catch below logs

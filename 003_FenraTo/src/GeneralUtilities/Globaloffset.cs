@@ -1049,7 +1049,7 @@ namespace FenraTo.GeneralUtilities
                 GlobalOffsetParam = new Model.GlobalOffsetMasterParam()
                 {
                     CFIRMNUMBER = CurrentCompany.Firmnumber,
-                    DTRANSACTIONDATE = DateTime.ParseExact(dtxtEntryDate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB")),
+                    DTRANSACTIONDATE = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtxtEntryDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB")),
                     ClientCode = string.IsNullOrWhiteSpace(cboClientCode.Text) ? string.Empty : cboClientCode.Text,
                     NPRODUCTCODE = lcStatus != "Insert" ? Convert.ToInt32(ntxtProdcode.Text) : ((Model.GetProductMaster)(ccboProduct.SelectedItem)).NPRODUCTCODE,
                     NBLOCKAMOUNT = string.IsNullOrWhiteSpace(ntxtBlockedAmount.Text) ? 0 : Convert.ToDouble(ntxtBlockedAmount.Text),

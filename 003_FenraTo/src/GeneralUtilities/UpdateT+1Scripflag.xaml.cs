@@ -151,11 +151,11 @@ namespace FenraTo.GeneralUtilities
             // The date text is normalised to a four-digit year and parsed as dd/MM/yyyy in en-GB.
             // This makes the value sent to the service match what the user sees, whatever the
             // machine culture is.
-            dtStart.DateTime = DateTime.ParseExact(dtStart.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+            dtStart.DateTime = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtStart.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
             // Only one date is shown in segregation mode, so the end date keeps whatever value it
             // already holds.
             if (optname != "brSegregatio3001")
-                dtEnd.DateTime = DateTime.ParseExact(dtEnd.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                dtEnd.DateTime = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtEnd.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
             loqwry = ServiceFactory.CreateQuanevoDataClient();
             grdearly.ShowLoadingPanel = true;
             // The handler is detached again in loqwry_getregofsecCompleted, so each refresh adds

@@ -1163,7 +1163,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                 if (DeCompressor.ErrorHandle(e.Error))
                 {
                     DuplexStatusByte _status = (DuplexStatusByte)e.ReportStatusn;
-                    List<DuplexStatus> lstStatus = (List<DuplexStatus>)FenraTo.Sockets.Serialization.Server.Deserialize(_status.ClientDetails);
+                    List<DuplexStatus> lstStatus = (List<DuplexStatus>)Serialization.Server.Deserialize(_status.ClientDetails);
                     if (mlist != null && mlist.Count > 0)
                     {
                         foreach (var item in lstStatus)  //clientcontractstatus
@@ -1240,8 +1240,8 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             try
             {
                 StartLoadingPanel("Loading");
-                FenraTo.ReportProgressDuplexProxy.ReportStatusByre _status = (FenraTo.ReportProgressDuplexProxy.ReportStatusByre)e.ReportStatusn;
-                List<ReportStatus> lst = (List<ReportStatus>)FenraTo.Sockets.Serialization.Server.Deserialize(_status.ClientDetails);
+                Model.ReportStatusByre _status = (Model.ReportStatusByre)e.ReportStatusn;
+                List<ReportStatus> lst = (List<ReportStatus>)Serialization.Server.Deserialize(_status.ClientDetails);
                 foreach (var item in lst)  //clientcontractstatus
                 {
                     if (tnOnlyEConfirm == 0)

@@ -223,7 +223,7 @@ namespace FenraTo.GeneralUtilities.Export
 		private GridControl GridGenerator()
 		{
 			this.grFTPositionDetails = new GridControl();
-			this.grFTPositionDetails.View = (DataViewBase)new EvraNex();
+			this.grFTPositionDetails.View = new EvraNex();
 			this.grFTPositionDetails.Columns.Clear();
 			this.grdColumnGenerate = new SearchBox();
 			this.lcFieldHeader = "Term Code|Client Name|Branch Code|Dealer|Expiry Date|Symbol|/ Price|OT|+ Quantity|+ Buy Value|- Quantity|- Sell Value|Successful Remarks";
@@ -242,7 +242,7 @@ namespace FenraTo.GeneralUtilities.Export
 		private GridControl GridActualGenerator()
 		{
 			this.grFTPositionDetails = new GridControl();
-			this.grFTPositionDetails.View = (DataViewBase)new EvraNex();
+			this.grFTPositionDetails.View = new EvraNex();
 			this.grFTPositionDetails.Columns.Clear();
 			this.grdColumnGenerate = new SearchBox();
 			this.lcFieldHeader = "Term Code|Client Name|Branch Code|Dealer|Expiry Date|Symbol|/ Price|OT|+ Quantity|+ Buy Value|- Quantity|- Sell Value|Successful Remarks";

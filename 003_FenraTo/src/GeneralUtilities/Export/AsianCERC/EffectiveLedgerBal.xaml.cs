@@ -56,7 +56,7 @@ namespace FenraTo.GeneralUtilities.Export.AsianCERC
                 cboSegment.Items.RemoveAt(3);
                 IsLoading = true;
                 objService = ServiceFactory.CreateQuanevoDataClient();
-                DateTime ldtFromDate = DateTime.ParseExact(dtpDate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                DateTime ldtFromDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtpDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 objService.GetExchangeDetailsCompleted += new EventHandler<GetExchangeDetailsCompletedEventArgs>(objService_GetExchangeDetailsCompleted);
                 objService.GetExchangeDetailsAsync(ldtFromDate, string.Empty);// to get exchange details 
             }
@@ -112,7 +112,7 @@ namespace FenraTo.GeneralUtilities.Export.AsianCERC
                 }
             }
 
-            tdDate = DateTime.ParseExact(dtpDate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+            tdDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtpDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
             IsLoading = true;
 
             lcFilename = string.Empty;

@@ -390,7 +390,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                 // Any failure while building columns is written to the error log with the method
                 // name. The exception is not rethrown, so the screen continues with whatever
                 // columns were created before the failure.
-                LDMain.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion

@@ -2299,7 +2299,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                         List<ModelRelRiskFact> listRelRiskMonitioring = new List<ModelRelRiskFact>();
                         List<ModelMarRiskMonitor> listMarRiskMonitioring = new List<ModelMarRiskMonitor>();
                         List<OdinMarginClientDetails> listOdinClientDetails = new List<OdinMarginClientDetails>();
-                        List<Ageing> listAgeing = new List<Ageing>();
+                        List<Model.Ageing> listAgeing = new List<Model.Ageing>();
                         List<OdinExportError> listError = new List<OdinExportError>();
 
                        
@@ -2323,7 +2323,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                         }
                         else if (e.UserState == "Ageing")
                         {
-                            listAgeing = DeCompressor.DeSerializeLarge<Ageing>(e.Result, false);
+                            listAgeing = DeCompressor.DeSerializeLarge<Model.Ageing>(e.Result, false);
 
                         }
                         else if (e.UserState == "Error Status")
