@@ -598,7 +598,7 @@ namespace FenraTo.GeneralUtilities
 				{
 					// The date is checked against the company year only for the three import
 					// options listed. Other options load without that check.
-					bool flag3 = !Helper.DateCheck(this.dtTransaction, this.dtTransaction, base.CurrentCompany.Startdate, base.CurrentCompany.Enddate, null, true);
+					bool flag3 = !Helper.DateCheck(this.dtTransaction, this.dtTransaction, CurrentCompany.Startdate, CurrentCompany.Enddate, null, true);
 					if (flag3)
 					{
 						return;

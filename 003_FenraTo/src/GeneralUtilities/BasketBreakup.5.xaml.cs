@@ -109,7 +109,7 @@ namespace FenraTo.GeneralUtilities
             }
             catch (Exception objex)
             {
-                LDErrorWriter.WriteToErrorLog(objex.Message, objex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(objex.Message, objex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -245,7 +245,7 @@ namespace FenraTo.GeneralUtilities
             }
             catch (Exception objex)
             {
-                LDErrorWriter.WriteToErrorLog(objex.Message, objex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(objex.Message, objex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

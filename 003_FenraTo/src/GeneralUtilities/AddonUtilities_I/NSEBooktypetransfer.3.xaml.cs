@@ -214,7 +214,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                 tcOption = this.OptionName;
                 // For that option, a transaction date outside the company's start and end dates
                 // stops here before IsLoading is set, so no request is sent.
-                if(!Helper.DateCheck(dtTransDate, dtTransDate, base.CurrentCompany.Startdate, base.CurrentCompany.Enddate))
+                if(!Helper.DateCheck(dtTransDate, dtTransDate, CurrentCompany.Startdate, CurrentCompany.Enddate))
                 {
                     return;
                 }
