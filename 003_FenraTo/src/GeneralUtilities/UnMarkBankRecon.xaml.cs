@@ -592,7 +592,7 @@ namespace FenraTo.GeneralUtilities
         /// Handles the getCashBankRegiCompleted event of the mBankDetails control.
         /// </summary>
         /// <param name="sender">The source of the event.</param>
-        /// <param name="e">The <see cref="LDMain.MainReportProxy.getCashBankRegiCompletedEventArgs"/> instance containing the event data.</param>
+        /// <param name="e">The <see cref="FenraTo.MainReportProxy.getCashBankRegiCompletedEventArgs"/> instance containing the event data.</param>
         void mBankDetails_getCashBankRegiCompleted(object sender, FenraTo.MainReportProxy.getCashBankRegiCompletedEventArgs e)
         {
             mBankDetails.getCashBankRegiCompleted -= new EventHandler<FenraTo.MainReportProxy.getCashBankRegiCompletedEventArgs>(mBankDetails_getCashBankRegiCompleted);
@@ -650,7 +650,7 @@ namespace FenraTo.GeneralUtilities
         /// Handles the getExchangeDetailsWithBookTypeCompleted event of the loWebSrv1 control.
         /// </summary>
         /// <param name="sender">The source of the event.</param>
-        /// <param name="e">The <see cref="LDMain.MISReportProxy.getExchangeDetailsWithBookTypeCompletedEventArgs"/> instance containing the event data.</param>
+        /// <param name="e">The <see cref="FenraTo.MISReportProxy.getExchangeDetailsWithBookTypeCompletedEventArgs"/> instance containing the event data.</param>
         void loWebSrv1_getExchangeDetailsWithBookTypeCompleted(object sender, FenraTo.MISReportProxy.getExchangeDetailsWithBookTypeCompletedEventArgs e)
         {
             proxy.getExchangeDetailsWithBookTypeCompleted -= new EventHandler<FenraTo.MISReportProxy.getExchangeDetailsWithBookTypeCompletedEventArgs>(loWebSrv1_getExchangeDetailsWithBookTypeCompleted);
@@ -699,7 +699,7 @@ namespace FenraTo.GeneralUtilities
         /// Handles the BankResponseFileSCCompleted event of the loSrv control.
         /// </summary>
         /// <param name="sender">The source of the event.</param>
-        /// <param name="e">The <see cref="LDMain.AddonProxy.BankResponseFileSCCompletedEventArgs"/> instance containing the event data.</param>
+        /// <param name="e">The <see cref="FenraTo.AddonProxy.BankResponseFileSCCompletedEventArgs"/> instance containing the event data.</param>
         void loSrv_BankResponseFileSCCompleted(object sender, FenraTo.AddonProxy.BankResponseFileSCCompletedEventArgs e)
         {
 
@@ -756,7 +756,7 @@ namespace FenraTo.GeneralUtilities
         /// Handles the GetCALTATRAContractSpecificationCompleted event of the loSrv control.
         /// </summary>
         /// <param name="sender">The source of the event.</param>
-        /// <param name="e">The <see cref="LDMain.AddonProxy.GetCALTATRAContractSpecificationCompletedEventArgs"/> instance containing the event data.</param>
+        /// <param name="e">The <see cref="FenraTo.AddonProxy.GetCALTATRAContractSpecificationCompletedEventArgs"/> instance containing the event data.</param>
         void loSrv_GetCALTATRAContractSpecificationCompleted(object sender, FenraTo.AddonProxy.GetCALTATRAContractSpecificationCompletedEventArgs e)
         {
             loSrv.GetCALTATRAContractSpecificationCompleted -= new EventHandler<FenraTo.AddonProxy.GetCALTATRAContractSpecificationCompletedEventArgs>(loSrv_GetCALTATRAContractSpecificationCompleted);
