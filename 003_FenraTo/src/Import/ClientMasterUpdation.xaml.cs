@@ -33,7 +33,6 @@ namespace FenraTo.Import
         #region Global Variable
 
         ImportProxy.ImportServiceClient loWebSrv = null;
-        DvCntrController loCntrl = null;
         string strRoleName = "INTTRADINGCLIMPORT";
         StreamReader sr = null;
         SearchBox grdColumnGenerate = null;

@@ -9,6 +9,16 @@ namespace FenraTo.MISReports
     using DevExpress.Xpf.Printing;
     public partial class AuditAcGeneralDtls : BaseControl, IBaseControl
     {
+        public string GetTitle()
+        {
+            return "Audit A/c General Details";
+        }
+
+        public System.Windows.Controls.Control DefaultFocusableControl
+        {
+            get { return dtxtFromDate; }
+        }
+
         #region Events
 
         /// <summary>

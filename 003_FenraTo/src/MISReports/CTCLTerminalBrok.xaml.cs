@@ -229,7 +229,7 @@ namespace FenraTo.MISReports
 
         #region ServiceEvents
 
-        void mOptionHistory_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void mOptionHistory_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
             mOptionHistory.GetRolesDetailsCompleted -= mOptionHistory_GetRolesDetailsCompleted;
 
@@ -477,7 +477,7 @@ namespace FenraTo.MISReports
             }
         }
 
-        void objQuanevo_getSettlementDetailsCompleted(object sender, getSettlementDetailsCompletedEventArgs e)
+        void objQuanevo_getSettlementDetailsCompleted(object sender, FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs e)
         {
             IsLoading = false;
             objQuanevo.getSettlementDetailsCompleted -= objQuanevo_getSettlementDetailsCompleted;

@@ -818,7 +818,7 @@ namespace FenraTo.MISReports
         /// This runs once per report requested in getClDetails. Every response carries all sixteen
         /// containers.
         /// </summary>
-        private void _proxy_getClientDetailsCompleted(object sender, getClientDetailsCompletedEventArgs e)     
+        private void _proxy_getClientDetailsCompleted(object sender, FenraTo.MISReportProxy.getClientDetailsCompletedEventArgs e)     
         {
             try
             {

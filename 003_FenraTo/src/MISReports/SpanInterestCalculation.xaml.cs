@@ -1157,7 +1157,7 @@ namespace FenraTo.MISReports
         /// The server returns a .csv name, but the file is sent zipped, so the save name is changed
         /// to .zip.
         /// </summary>
-        void _ReportDataProxy_SpaninterestcalculationCSVCompleted(object sender, SpaninterestcalculationCSVCompletedEventArgs e)
+        void _ReportDataProxy_SpaninterestcalculationCSVCompleted(object sender, FenraTo.ReportDataProxy.SpaninterestcalculationCSVCompletedEventArgs e)
         {
             this.IsLoading = false;
             _ReportDataProxy.SpaninterestcalculationCSVCompleted -= new EventHandler<SpaninterestcalculationCSVCompletedEventArgs>(_ReportDataProxy_SpaninterestcalculationCSVCompleted);
@@ -1463,7 +1463,7 @@ namespace FenraTo.MISReports
         /// <summary>
         /// Fills the multi-select client window, sorted by account name.
         /// </summary>
-        void objMainReport_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        void objMainReport_getClientlisttableCompleted(object sender, FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs e)
         {
             objMainReport.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
             IsLoading = false;

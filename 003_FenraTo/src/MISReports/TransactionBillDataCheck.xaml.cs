@@ -10,6 +10,7 @@ using System.Windows.Ink;
 using System.Windows.Media.Animation;
 using AppControls;
 using DevExpress.Xpf.Grid;
+using DevExpress.Xpf.Core;
 using TalteTra;
 using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;

@@ -1106,7 +1106,7 @@ namespace FenraTo.MISReports
             loBaseDx.Title = "Equate Margin Upload";
             loBaseDx.ShowDialog();
         }
-        void webSrv_getExchangeDetailsCompleted(object sender, getExchangeDetailsCompletedEventArgs e)
+        void webSrv_getExchangeDetailsCompleted(object sender, FenraTo.UtilityServiceProxy.getExchangeDetailsCompletedEventArgs e)
         {
             _proxyUtility.getExchangeDetailsCompleted -= new EventHandler<getExchangeDetailsCompletedEventArgs>(webSrv_getExchangeDetailsCompleted);
             List<ListContainer> lCont;

@@ -2,7 +2,6 @@ using System;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
-using Microsoft.Windows.Controls;
 using DevExpress.Xpf.Grid;
 using System.Windows.Data;
 using System.Collections.ObjectModel;

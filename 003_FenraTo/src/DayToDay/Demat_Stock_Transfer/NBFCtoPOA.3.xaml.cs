@@ -15,7 +15,6 @@ using GETAllTimeStampEntry = Model.GETAllTimeStampEntry;
 using S2DAPIParamReceipt = Model.S2DAPIParamReceipt;
 using Microsoft.Win32;
 using DevExpress.Xpf.Controls;
-using System.Linq.Dynamic;
 using DevExpress.XtraReports.UI;
 using FenraTo.MainReportProxy;
 using System.ServiceModel.Channels;

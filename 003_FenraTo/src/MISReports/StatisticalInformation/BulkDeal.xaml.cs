@@ -347,7 +347,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 DeCompressor.UnZipFileOpen(DownloadFile);
         }
 
-        void mClient_getBulkdealdetailsCompleted(object sender, getBulkdealdetailsCompletedEventArgs e)
+        void mClient_getBulkdealdetailsCompleted(object sender, FenraTo.MISReportProxy.getBulkdealdetailsCompletedEventArgs e)
         {
             base.IsLoading = false;
             mClient.getBulkdealdetailsCompleted -= new EventHandler<getBulkdealdetailsCompletedEventArgs>(mClient_getBulkdealdetailsCompleted);

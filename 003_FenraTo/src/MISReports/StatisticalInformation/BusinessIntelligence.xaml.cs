@@ -283,7 +283,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 _AddonProxy.GetRolesDetailsAsync("EXCHSTOCKPLEDGE", "", "");
         }
 
-        void _AddonProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void _AddonProxy_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
             // The handler detaches itself first, so a later CheckRole does not add a second
             // subscription.
@@ -966,7 +966,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
-        private void mclient_SaveDataCompleted(object sender, SaveDataCompletedEventArgs e)
+        private void mclient_SaveDataCompleted(object sender, FenraTo.MISReportProxy.SaveDataCompletedEventArgs e)
         {
             IsLoading = false;
             mclient.SaveDataCompleted -= mclient_SaveDataCompleted;

@@ -28,6 +28,7 @@ using AppControls;
 using FenraTo.ReportDataProxy;
 
 using DevExpress.Xpf.Core;
+using DevExpress.Xpf.Controls;
 using DevExpress.Office.Utilities;
 
 namespace FenraTo.MISReports.StatisticalInformation

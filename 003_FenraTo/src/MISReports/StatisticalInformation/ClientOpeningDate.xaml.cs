@@ -391,7 +391,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         /// Handles the print reply. The handler is detached first so a later print does not fire it
         /// twice on the same client.
         /// </summary>
-        void mClient_getDosSaudaregisterCompleted(object sender, getDosSaudaregisterCompletedEventArgs e)
+        void mClient_getDosSaudaregisterCompleted(object sender, FenraTo.MainReportProxy.getDosSaudaregisterCompletedEventArgs e)
         {
             try
             {
@@ -613,7 +613,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 mOptionHistory.GetRolesDetailsAsync("NAVDETAILSADD", "NAVDETAILSEDIT", "", null);
         }
 
-        void mOptionHistory_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void mOptionHistory_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
             mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
             if (e.Error != null) 

@@ -695,7 +695,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 "|No. of Days : " + txtNoOfDays.Text;
         }
 
-        private void objService_getDormantaccountdetailsCompleted(object sender, getDormantaccountdetailsCompletedEventArgs e)
+        private void objService_getDormantaccountdetailsCompleted(object sender, FenraTo.ReportDataProxy.getDormantaccountdetailsCompletedEventArgs e)
         {
             IsLoading = false;
 
@@ -745,7 +745,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             }
         }
 
-        private void mClient_getDormantaccountdetailsCompleted(object sender, getDormantaccountdetailsCompletedEventArgs e)
+        private void mClient_getDormantaccountdetailsCompleted(object sender, FenraTo.MISReportProxy.getDormantaccountdetailsCompletedEventArgs e)
         {
             IsLoading = false;
             mClient.getDormantaccountdetailsCompleted -= new EventHandler<getDormantaccountdetailsCompletedEventArgs>(mClient_getDormantaccountdetailsCompleted);

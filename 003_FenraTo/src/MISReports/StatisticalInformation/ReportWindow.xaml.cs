@@ -2270,7 +2270,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 loWebSrv3.InsertEmailLogAsync(e.ItemInfo.Name);
             }
         }
-        private void proxy_InsertEmailLogCompleted(object sender, InsertEmailLogCompletedEventArgs e)
+        private void proxy_InsertEmailLogCompleted(object sender, FenraTo.DuplexServiceProxy.InsertEmailLogCompletedEventArgs e)
         {
         }
         private void ButtonInfo_Click(object sender, RoutedEventArgs e)

@@ -1660,7 +1660,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
             }
         }
 
-        void loWebSrv1_getClientlistableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        void loWebSrv1_getClientlistableCompleted(object sender, FenraTo.QueryDataProxy.getClientlisttableCompletedEventArgs e)
         {
             try
             {

@@ -23,7 +23,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
         /// Runs when the levies report data arrives. It builds the header captions, packs them into
         /// reportTypeName, unzips the result and opens the report preview.
         /// </summary>
-        void loRptLevies_getExtraLeviesCompleted(object sender, getExtraLeviesCompletedEventArgs e)
+        void loRptLevies_getExtraLeviesCompleted(object sender, FenraTo.ReportDataProxy.getExtraLeviesCompletedEventArgs e)
         {
             try
             {
