@@ -5,7 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class ClientDealerMappingParamSC
+    public class ClientDealerMappingParamSC : ModelBase<ClientDealerMappingParamSC>
     {
         [DataMember]
         public string COPTION { get; set; }

@@ -5,7 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class ContractFileGenerationSc
+    public class ContractFileGenerationSc : ModelBase<ContractFileGenerationSc>
     {
         [DataMember]
         public string lcClientCode { get; set; }

@@ -5,7 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class PrePrintedCommonContractMCXSC
+    public class PrePrintedCommonContractMCXSC : ModelBase<PrePrintedCommonContractMCXSC>
     {
         [DataMember]
         public bool NSelect { get; set; }

@@ -5,7 +5,7 @@ using System.Runtime.Serialization;
 namespace Model
 {
     [DataContract]
-    public class PrePrintedCommonContractNCDEXSC
+    public class PrePrintedCommonContractNCDEXSC : ModelBase<PrePrintedCommonContractNCDEXSC>
     {
         [DataMember]
         public bool NSelect { get; set; }

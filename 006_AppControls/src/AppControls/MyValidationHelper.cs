@@ -15,6 +15,23 @@ namespace AppControls
 {
     public static class MyValidationHelper
     {
+        // The rule a screen names on an editor in XAML (Empty, LookUpEmptyCheck).
+        // Either rule fails an empty value, as IsValidString does.
+        public static readonly DependencyProperty ValidateProperty =
+            DependencyProperty.RegisterAttached("Validate", typeof(string), typeof(MyValidationHelper),
+                new PropertyMetadata(null, (d, e) =>
+                {
+                    BaseEdit edit = d as BaseEdit;
+                    if (edit == null) return;
+                    edit.Validate -= ValidateRule;
+                    if (!string.IsNullOrEmpty((string)e.NewValue)) edit.Validate += ValidateRule;
+                }));
+        private static void ValidateRule(object sender, ValidationEventArgs e)
+        {
+            e.IsValidString(GetErrorLabel((DependencyObject)sender));
+        }
+        public static string GetValidate(DependencyObject d) { return (string)d.GetValue(ValidateProperty); }
+        public static void SetValidate(DependencyObject d, string value) { d.SetValue(ValidateProperty, value); }
 
         /// <summary>
         /// Commits any pending cell edit first so the current row counts. Returns true as soon as
