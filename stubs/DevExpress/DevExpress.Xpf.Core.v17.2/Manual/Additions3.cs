@@ -19,3 +19,21 @@ namespace DevExpress.Xpf.Grid
         public bool IsValid { get; set; }
     }
 }
+
+namespace DevExpress.Xpf.Editors.DataPager
+{
+    // The view a DataPager pages through: the items of the list it was made from.
+    public class PagedCollectionView : System.Collections.Generic.IEnumerable<object>
+    {
+        private readonly System.Collections.Generic.List<object> items = new System.Collections.Generic.List<object>();
+
+        public PagedCollectionView(System.Collections.IEnumerable source)
+        {
+            if (source != null)
+                foreach (object item in source) items.Add(item);
+        }
+
+        public System.Collections.Generic.IEnumerator<object> GetEnumerator() { return items.GetEnumerator(); }
+        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return items.GetEnumerator(); }
+    }
+}
