@@ -204,7 +204,33 @@ namespace AppControls
         /// ScheduleJob carries a Description, so reading that attribute for any other member finds
         /// none.
         /// </summary>
-        Link
+        Link,
+        // buttons the screens name that no action bar here carries (after Link, so the values above stay)
+        AddButton, AddNew, AddOption, AddTwo, Addition, AddlEntry, AddnTypeSave, AdvanceOptions, All,
+        Allocation, Authorize, Auto, BTN_FILECSV, Back, Basic, Basic_ExcelToGrid, Basic_Export, Begin,
+        Blank, BtnImport, BtnInfo, BtnPreview, BtnPrint, BtnPrintFile, BtnProcess, BtnRecalc, BtnSave,
+        CANCEL, CANCELIMPORT, CGroup, CRUD_grpOK, CancelButton, Clear, ClearAll, Close, Code, Counter,
+        Create, CreateSingleExcelFile, CrudSlave3, Custom, DASHBOARD, DeleteButton, DeleteRec,
+        DeleteSelected, DeleteSelectedAll, Design, DetailClick, Duplicate, EXCEL, EXCELEXPORT,
+        EditButton, EditTagging, Email, EmailRelease, EnableRefresh, EnableSave, End, ExcelButton,
+        ExcelExport, ExcelFile, ExcelSelect, Execute, Exit, ExportAPI, ExportButton, ExportExcel,
+        ExportHis, ExportInMDIExcel, Export_Excel, ExporttoExcel, ExtraButton1, FIRST, Fetch, Filter,
+        FilterOk, FinacialPostingCTCL, Final, Find, FirstPrintButton, FlexiView, Format, Forward,
+        Ftoggle, FundTrans, Generate, GeneratePrint, Go, Grid, Help, IMPORT, INFO, ImportButton,
+        ImportXML, InfoButton, InfoItem, Information, Infoview, Insert, InstitutionalBasket, JustExcel,
+        LAST, Load, LoadReport, LoadTemplate, LookUp, MTokenChallan, MakeAsCheches, Mark, MasterDetail,
+        MemoPad, Modify, NEXT, NSEScripMaster, Naavigation, Name, NarrationBook, Navigate, Navigation,
+        New, NoAccess, Notify, NotionalSave, OK, OKButton, OkButton, Okay, Open, Other, Other1, Others,
+        PDF, POP, PREVIOUS, PRINT, PreView, PreferenceDefault, PreferenceSettings, Preferences, Preview,
+        PrintAll, PrintBtn, PrintButton, PrintByCA, PrintGrid, PrintReport, Proceed, Process, Ptoggle,
+        Query, REFRESH, ReLoad, Refersh, RefreshButton, RefreshData, Regenerate, ReleaseAll, Report,
+        ReportEntry, Reset, Retention, Retrieve, Returns, Reverse, SAVE, SRowBack, SRowForward,
+        STARTIMPORT, SaveButton, SaveChanges, SaveDos, SaveRecord, SaveType, SaveandCancel, Saved,
+        Screen, ScreenEMail, SearchButton, Select, SelectAll, SelectedData, Send, SendSMSButton, SendSms,
+        SlipMail, Slipdetails, Sms, SortFilter, StraightThrough, Submenu, Submit, Table, Undo, Update,
+        UpdateStatus, Upload, UploadFile, Validate, View, VoucherClear, WorkDataGrid, XL, Zoom,
+        ZoomClick, btnBHCTSSearch, btnDelete, btnEdit, btnExcel, btnPrint, btnRefresh, delete, filter,
+        print, save, sms
 
     }
 
@@ -341,7 +367,16 @@ namespace AppControls
         /// <summary>
         /// cancel pressed (BaseControl_FormStateChanged tests for it)
         /// </summary>
-        CancelPressed
+        CancelPressed,
+        // states the screens set themselves (this control never sets them)
+        APPEND, Added, Created, Deleted, Display, Edited, Inserted, Navigate, Open, Refreshed, Saved,
+        Updated, View,
+        // the screens' names for the states above
+        ADD = AddingNew, Add = AddingNew, Adding = AddingNew, Blank = IsIdeal, DELETE = Deleting,
+        Delete = Deleting, EDIT = UpdatingPrevious, Edit = UpdatingPrevious, Editing = UpdatingPrevious,
+        FORMDELETE = Deleting, FORMINSERT = AddingNew, FORMUPDATE = UpdatingPrevious, Idle = IsIdeal,
+        Insert = AddingNew, New = AddingNew, Non = IsIdeal, None = IsIdeal, Ready = IsIdeal,
+        Search = Searching, Undefined = IsIdeal
     }
 
     /// <summary>
@@ -368,7 +403,19 @@ namespace AppControls
         /// <summary>
         /// Yes,No,Cancel
         /// </summary>
-        YesNoCancel
+        YesNoCancel,
+        // button sets the screens name that the message window does not lay out
+        Btn, Btn4, BtnOpenFile, ButtonOkOpenFolder, DirectoryExport, ExportOpenCancel, ICONE,
+        InformationWithCancelYesNo, No, NoYes, OkNotUse, OkOpenFile, OkOpenFolder, Open, OpenFile,
+        OpenFolder, QNO, Ques_YesNo, Save, SaveCancel, SaveCanclDel, SaveClose, SaveForm, SaveSetting,
+        ShowYesNo, TabEmail, Yes, YesNoAll, YesNoCancelSave, YesNoChoice, _OKOption, _YesNoOption, don,
+        // the screens' spellings of the button sets above
+        BtnOK = Ok, BtnOk = Ok, BtnYesNo = YesNo, BtnYesNoCancel = YesNoCancel, ButtonOk = Ok,
+        ButtonYesNo = YesNo, Button_Ok = Ok, ButtonsOkCancel = OkCancel, MSGOK = Ok, MSGYESNO = YesNo,
+        OK = Ok, OKCANCEL = OkCancel, OKCancel = OkCancel, OKOnly = Ok, OKOpen = OkOpen,
+        OK_CANCEL = OkCancel, OKandOpen = OkOpen, OkOnly = Ok, OpenOk = OkOpen, YESNO = YesNo,
+        Yes_No = YesNo, btnOK = Ok, btnOk = Ok, btnOkCancel = OkCancel, btnOkOnly = Ok, btnYesNo = YesNo,
+        yesno = YesNo, yesnocancel = YesNoCancel
     }
 
     /// <summary>
