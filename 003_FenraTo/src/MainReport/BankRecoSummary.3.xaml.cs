@@ -11,26 +11,16 @@ using DevExpress.Xpf.Editors;
 using System.Windows.Threading;
 using DevExpress.Xpf.Grid;
 using AppControls;
-using LDMain.LDUtility;
-using LDMain.ExceptionHandling;
 using DevExpress.Xpf.Grid.Printing;
 using ICSharpCode.SharpZipLib.Zip;
 using System.Globalization;
 using Model;
-using AddonModules.UserControls.RetailConsole1;
 using System.Data;
 using DevExpress.XtraPrinting;
 using FenraTo.AddonProxy;
-using LDMain.Class;
-using LDMain.DialogForms;
-using LDMain.Forms.UIPreferences;
-using LDMain.Forms.UIPreferencesGrids;
 using FenraTo.MainReport;
-using LDMain.MultiTransaction;
 using MessageBox = System.Windows.MessageBox;
 using System.Windows.Media.Animation;
-using AddonModules.Report;
-using LDMain.MessageTray;
 
 namespace FenraTo.MainReport
 {

@@ -10,7 +10,6 @@ using DevExpress.Xpf.Grid;
 using FenraTo.MainReportProxy;
 using Model;
 using ServerSerialization;
-using LDMain.LDLoginProxy;
 using System.Configuration;
 using DevExpress.Xpf.Docking;
 using Serialization;

@@ -3,13 +3,11 @@ using System.Linq;
 using System.Collections.Generic;
 using System.Windows.Controls;
 using DevExpress.Xpf.Grid;
-using LDAddon.BLL;
 using FenraTo.MainReportProxy;
-using LDMain.StandardParametersProxy;
 using FenraTo.MainReport;
 using Model;
 using System.Windows;
-using TalteTra.CommonHelper;
+using TalteTra;
 using DevExpress.Xpf.Editors;
 using Microsoft.VisualBasic;
 

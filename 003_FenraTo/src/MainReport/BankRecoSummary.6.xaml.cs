@@ -7,8 +7,6 @@ using System.Windows.Documents;
 using System.Windows.Media.Animation;
 using System.Windows.Shapes;
 using AppControls;
-using LDAddon.bll;
-using LDMain.AddonBRProxy;
 using FenraTo.AddonProxy;
 using FenraTo.MainReportProxy;
 using Model;

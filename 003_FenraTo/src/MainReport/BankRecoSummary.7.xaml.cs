@@ -9,7 +9,6 @@ using System.Windows.Media.Animation;
 using AppControls;
 using FenraTo.MainReportProxy;
 using FenraTo.AddonProxy;
-using LDObjectContainer;
 using System.Linq;
 using Model;
 

@@ -15,7 +15,7 @@ using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.InteropServices.ReflectionExtension;
 using DevExpress.Xpf.Printing;
-using LD.Model;
+using Model;
 using TalteTra;
 using FenraTo.AddonProxy;
 using FenraTo.MainReportProxy;

@@ -8,14 +8,7 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.PdfViewer;
 using DevExpress.XtraPrinting;
-using SolvoRa.Display;
-using SolvoRa.LDMain.MainReport;
-using SolvoRa.LDMain.MainReport.Display;
-using SolvoRa.LDMain.MainReport.PostService;
 using Model;
-using Model.Common;
-using Model.ZallaniaService;
-using Model.Views;
 using System.Windows;
 using System.Windows.Controls;
 

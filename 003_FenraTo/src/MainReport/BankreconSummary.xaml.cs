@@ -18,8 +18,7 @@ using System.IO.Compression;
 using DevExpress.Xpf.Bars;
 using Dxe = DevExpress.Xpf.Editors;
 using TalteTra;
-using LDAddon.bll;
-using LD.Model;
+using Model;
 
 
 namespace FenraTo.MainReport

@@ -11,7 +11,6 @@ using TalteTra;
 using FenraTo.AddonProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
-using FenraTo.Web.Reports.MainReport;
 using Model;
 using System;
 using System.Collections.Generic;

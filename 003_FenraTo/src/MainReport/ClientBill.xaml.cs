@@ -11,7 +11,6 @@ using System.Windows.Media.Animation;
 using System.ServiceModel;
 using Model;
 using FenraTo.Common;
-using LDMain.Enumerators;
 using FenraTo.LDErrorWriter;
 using AppControls;
 using System.Xml.Linq;
@@ -20,12 +19,10 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Core;
 using FenraTo.QueryDataProxy;
-using FenraTo.QuanevoData.ClientwiseDetails.Transactions;
 using FenraTo.ReportDataProxy;
 using System.IO;
 using System.IO.Compression;
 using FenraTo.ReportProgressDuplexProxy;
-using LDMain.Utilities;
 using FenraTo.CustomControl;
 using FenraTo.MainReportProxy;
 using FenraTo.AddonProxy;
@@ -34,13 +31,11 @@ using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrintingLinks;
 using System.Timers;
-using LDMain.ReportExcel;
 using DevExpress.Xpf.Ribbon.Customization;
 using DevExpress.XtraPrinting.Drawing;
 using System.ComponentModel;
 using System.Reflection;
 using DevExpress.XtraPrinting.BarCode;
-using LDAddon.bll;
 
 namespace FenraTo.MainReport
 {

@@ -8,7 +8,6 @@ using System.Windows.Documents;
 using System.Windows.Shapes;
 using AppControls;
 using System.Net.Mail;
-using LDAddon.bll;
 using DevExpress.Spreadsheet;
 using DevExpress.Pdf.Native;
 using DevExpress.Office.Utils;
@@ -25,7 +24,6 @@ using DevExpress.Data;
 
 using DevExpress.Xpf.NavBar;
 using DevExpress.Xpf.Data;
-using LD.Model.protobuf;
 
 namespace FenraTo.MainReport
 {

@@ -7,7 +7,6 @@ using DevExpress.Xpf.Grid;
 using Model;
 using System.IO;
 using System.Windows.Controls;
-using FenraTo.Properties;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
 using System.Reflection;
@@ -17,7 +16,6 @@ using DevExpress.Xpf.Printing;
 using FenraTo.MainReports;
 using System.ServiceModel;
 using System.ComponentModel;
-using FenraTo.MainReportDuplexProxy;
 using FenraTo.ReportProgressDuplexProxy;
 
 namespace FenraTo.MainReport

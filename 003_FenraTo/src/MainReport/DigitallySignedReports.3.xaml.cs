@@ -1,19 +1,11 @@
 using AppControls;
 using DevExpress.Xpf.Grid;
-using LD.Model;
-using LDAddon;
-using LDAddon.ReportClient;
-using LDMain.CommonAssembly;
 using FenraTo.CustomControl;
 using FenraTo.DuplexProxy;
 using FenraTo.MainReportProxy;
-using LDMain.MasterProxyMail;
 using FenraTo.ReportDataProxy;
-using LDMain.ReportExportProxy;
-using LDMain.ReportProxy;
 using Microsoft.VisualBasic;
 using Model;
-using SharpZipLib.Zip;
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -25,9 +17,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Controls.Primitives;
 using System.Windows.Documents;
-using LDMain.BaseClasses;
-using LDShared;
-using LDShared.Serialization;
 using System.Xml.Serialization;
 
 namespace FenraTo.MainReport

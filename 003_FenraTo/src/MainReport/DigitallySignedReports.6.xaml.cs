@@ -18,8 +18,6 @@ using FenraTo.ReportDataProxy;
 using System.Windows.Forms;
 using Serialization;
 using FenraTo.ReportProgressDuplexProxy;
-using LDReports;
-using LDHelper;
 using System.Windows.Controls.Primitives;
 
 

@@ -11,18 +11,13 @@ using DevExpress.Xpf.Grid;
 using DevExpress.XtraPrinting;
 using DevExpress.Xpf.PdfViewer;
 
-using LDAddon.bll.Server.InitialmarginSpawn;
-using LDAddon.bll.Server.ListedDerivativeSpawn;
-using LDAddon.bll.Server.MTFSpawn;
 
-using SolvoRa.Report.digitallysignedreports.MargintrasReports;
 
 using FenraTo.AddonProxy;
 using FenraTo.CustomControl;
 using FenraTo.DuplexProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReports;
-using FenraTo.MainReport.Converters;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.ReportProgressDuplexProxy;
@@ -33,22 +28,11 @@ using Microsoft.Win32;
 
 using TalteTra;
 
-using LDAddon.bll.Server.NoticeGenerationSpawn;
 
-using SolvoRa.ErrorWindow;
 
 using System.ServiceModel;
-using SolvoRa.Report.digitallysignedreports.FormDB;
-using LDMain.Properties;
-using LDAddon.bll.Server.clientbills;
 using FenraTo.QueryDataProxy;
-using LDAddon.bll.Server.FinarchSpawn;
-using LDAddon.bll.Server.ClientMarginSpawn;
-using LDAddon.bll;
 using System.Windows;
-using LDAddon.bll.Server.Digitallysigned;
-using LDMain.Convertors;
-using LDAddon.bll.Server.InterestSpawn;
 
 namespace FenraTo.MainReport
 {

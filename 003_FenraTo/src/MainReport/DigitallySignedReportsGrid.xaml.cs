@@ -1,6 +1,5 @@
 using AppControls;
 using DevExpress.Xpf.Grid;
-using LD.Model.protobuf;
 using Model;
 using System;
 using System.Collections.Generic;

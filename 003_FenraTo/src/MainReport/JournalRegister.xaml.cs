@@ -18,7 +18,7 @@ using DevExpress.Xpf.Docking;
 using System.IO;
 using System.Windows.Media.Imaging;
 using FenraTo.MainReportProxy;
-using FenraTo.Model;
+using Model;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Docking.Base;
 using System.Xml.Linq;

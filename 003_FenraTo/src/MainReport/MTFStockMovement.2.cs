@@ -13,21 +13,13 @@ using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Controls.Native;
 using DevExpress.Xpf.Editors.Settings;
 using AppControls;
-using FenraTo.EquityProxy;
 using Model;
 using FenraTo.MasterProxy;
 using Model;
 using FenraTo.SystemSupportProxy;
 using Model;
-using AldeRia.Model;
-using AldeRia.bll;
 using DevExpress.XtraReports.UI;
-using LD.Business;
-using User;
-using App;
-using SharpZipLib.Zip;
 using Model;
-using Utility;
 
 namespace FenraTo.MainReport
 {

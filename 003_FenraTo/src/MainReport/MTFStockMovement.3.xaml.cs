@@ -14,13 +14,10 @@ using System.Data;
 using FenraTo.LDErrorWriter;
 using Xceed.Wpf.Toolkit;
 using Model;
-using FenraTo.MasterEntry;
 using System.IO;
 using Microsoft.Win32;
 using DevExpress.Xpf.Printing;
-using FenraTo.TradeOperMasterProxy;
 using DevExpress.XtraPrinting;
-using FenraTo.MainReport.IPO;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Grid;
 

@@ -9,7 +9,6 @@ using System.Windows.Input;
 using System.Windows.Media.Animation;
 using System.ServiceModel;
 using Serialization;
-using Compression;
 using System.IO;
 using System.Data;
 using System.ComponentModel;
@@ -17,14 +16,8 @@ using System.Globalization;
 
 using AppControls;
 using Model;
-using LDMain.SalesLetterReportProxy;
-using LDMain.SalesLetterReviewProxy;
-using LDMain.PreClosingSettingProxy;
 using DevExpress.Xpf.Editors;
-using Helpers;
 using FenraTo.MainReportProxy;
-using LDMain.FullYearProxy;
-using SolvoRa.Report;
 using DevExpress.XtraReports;
 using DevExpress.Mvvm;
 using DevExpress.Xpf.Printing;
@@ -34,22 +27,16 @@ using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Core.ServerMode;
 using DevExpress.Xpf.Grid.Native;
-using LDErrorWriter;
-using LDMain.UtilityServices;
-using PagedDataGrid;
 using System.Reflection;
 using System.Security.Cryptography;
 using DevExpress.Xpf.PdfViewer;
 using DevExpress.Xpf.DocumentViewer;
 using DevExpress.Mvvm.POCO;
-using System.ComponentModel.DataAnnotations;
 using DevExpress.Xpf.Accordion;
 using DevExpress.Xpf.Core;
 using DevExpress.XtraGrid;
-using CustomControl;
 using DevExpress.Xpf.Charts;
 using DevExpress.Xpf.Grid.Extensions;
-using ReportViewer;
 
 
 

@@ -10,17 +10,12 @@ using AppControls;
 using Model;
 using FenraTo.MasterProxy;
 using FenraTo.UtilityServiceProxy;
-using LDMain.AvailableTabProxy;
 using System.Windows.Threading;
 using System.Linq;
 using FenraTo.QueryDataProxy;
 using DevExpress.Xpf.Grid;
 using DevExpress.XtraReports.UI;
-using LDAddon.AForge;
 using FenraTo.DayToDayProxy;
-using LDAddon.iTextSharp.text.pdf;
-using LDAddon.iTextSharp.text;
-using LDAddon.bll;
 using System.ServiceModel;
 using FenraTo.AddonProxy;
 

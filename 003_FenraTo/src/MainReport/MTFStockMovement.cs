@@ -18,9 +18,7 @@ using System.Collections.Concurrent;
 
 using Model;
 
-using SolvoRa.Report;
 using AppControls;
-using FenraTo.AddonService;
 
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
@@ -28,9 +26,7 @@ using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Controls;
 using TalteTra;
-using TalteTra.General;
 
-using MelriFen;
 
 using DataColumn = System.Data.DataColumn;
 using MessageBoxButton = System.Windows.MessageBoxButton;
@@ -38,11 +34,10 @@ using MessageBoxResult = System.Windows.MessageBoxResult;
 
 using System.Windows.Threading;
 
-using TalteTra.Controls;
 
 using FenraTo.AddonProxy;
 
-using Helper = SolvoRa.Report.Helper;
+using Helper = FenraTo.Helper;
 #endregion
 
 namespace FenraTo.MainReport

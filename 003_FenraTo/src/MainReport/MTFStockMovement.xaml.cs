@@ -7,9 +7,7 @@ using System.Windows.Documents;
 using System.Windows.Media.Effects;
 using AppControls;
 using Model;
-using LDMain.BillInstructionReportProxy;
 using FenraTo.CustomControl;
-using LDMain.MetaData;
 using System.Globalization;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Grid.Printing;
@@ -18,12 +16,8 @@ using DevExpress.XtraPrinting;
 using FenraTo.MasterProxy;
 using FenraTo.QueryDataProxy;
 using DevExpress.Xpf.Grid;
-using LDMain.JournalProxy;
-using NotificationProxy;
-using LDAddon.bll;
 using FenraTo.MainReportProxy;
 using DevExpress.Data.Filtering;
-using Infrastructure.SerializerUtility;
 
 namespace FenraTo.MainReport
 {

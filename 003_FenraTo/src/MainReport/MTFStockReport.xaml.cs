@@ -6,7 +6,6 @@ using System.Windows.Controls.Primitives;
 using System.Windows.Threading;
 using System.Xml.Serialization;
 
-using AddonModules;
 
 using AppControls;
 
@@ -24,15 +23,11 @@ using ICSharpCode.SharpZipLib.Zip;
 
 using TalteTra;
 
-using LD.Models;
 
-using LDAddon.bll;
 
 using SolvoRa;
-using SolvoRa.Report;
 
 using FenraTo.AddonProxy;
-using LDMain.CommonOperationProperty;
 using FenraTo.CustomControl;
 using FenraTo.DayToDayProxy;
 using FenraTo.MainReportProxy;

@@ -9,7 +9,6 @@ using System.Windows.Documents;
 using System.Windows.Media.Animation;
 using DevExpress.Xpf.Grid;
 using Model;
-using FenraTo.EvnoNia;
 using DevExpress.Xpf.Printing;
 using AppControls;
 using FenraTo.MainReportProxy;

@@ -10,7 +10,6 @@ using Model;
 using FenraTo.UtilityServiceProxy;
 using System.IO;
 using Microsoft.Win32;
-using Model.SearchWindow;
 using System.Windows.Markup;
 using System.Linq;
 using FenraTo.SystemSupportProxy;

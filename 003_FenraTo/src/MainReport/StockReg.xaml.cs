@@ -10,9 +10,7 @@ using System.Windows.Input;
 using System.Windows.Media.Animation;
 using FenraTo.MainReportProxy;
 using Model;
-using FenraTo.Web.Reports;
 using DevExpress.Xpf.Grid;
-using FenraTo.Web.Serializer;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Editors.Settings;
 using FenraTo.ReportDataProxy;
@@ -20,7 +18,6 @@ using FenraTo.ReportProgressDuplexProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.DayToDayProxy;
 using System.IO;
-using ZipInflatorLib;
 using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 

@@ -14,14 +14,11 @@ using System.Windows.Markup;
 using Xceed.Wpf.Toolkit;
 using System.Reflection;
 using System.Globalization;
-using LDMain.UdsProxy;
 using FenraTo.MainReport;
 using FenraTo.LDErrorWriter;
 using FenraTo.AddonProxy;
 using FenraTo.CustomControl;
 using FenraTo.ReportProgressDuplexProxy;
-using LDMain.ReportSubFinancialYear;
-using LDMain.Web.Reports;
 using DevExpress.Xpf.Editors;
 
 namespace FenraTo.MainReport

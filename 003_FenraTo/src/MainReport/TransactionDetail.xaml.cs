@@ -7,7 +7,6 @@ using System.Windows;
 using AppControls;
 using DevExpress.Xpf.Editors.Helpers;
 using DevExpress.Xpf.Grid;
-using LD.Model;
 using FenraTo.QueryDataProxy;
 using Model;
 using System.Windows.Controls;

@@ -13,17 +13,13 @@ using DevExpress.Xpf.Editors.Controls;
 using DevExpress.Xpf.Grid;
 using DevExpress.XtraReports.UI;
 using TalteTra;
-using LD.Model;
-using LDAddon.bll;
+using Model;
 using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;
 
 using FenraTo.ReportDataProxy;
-using LDMain.Web.Reports.MainReport;
-using ExportType = TalteTra.ExportType;
 using MessageBoxButton = System.Windows.MessageBoxButton;
-using Error = FenraTo.ReportDataProxy.Error;
 
 #endregion
 

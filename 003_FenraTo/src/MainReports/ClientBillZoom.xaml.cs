@@ -21,14 +21,12 @@ using DevExpress.XtraPrinting;
 using DevExpress.XtraReports;
 using DevExpress.XtraReports.UI;
 using DevExpress.Xpf.Grid;
-using LDAddon.bll;
 using Microsoft.VisualBasic;
 
 using AppControls;
-using LD.Model;
+using Model;
 
 using TalteTra;
-using Model = LD.Model;
 using System.Windows.Media;
 
 using FenraTo.MainReportProxy;

@@ -1,5 +1,4 @@
 using AppControls;
-using LDMain.AppResource;
 using FenraTo.ReportDataProxy;
 using Model;
 using System;
@@ -18,7 +17,6 @@ using DevExpress.Xpf.Docking;
 using System.Reflection;
 using FenraTo.LDErrorWriter;
 using DevExpress.Xpf.Grid;
-using LDMain.AppResource.LDResourcesProxy;
 using Xceed.Wpf.Toolkit.Core.Utilities;
 using DevExpress.Xpf.Editors;
 using System.Windows.Controls;

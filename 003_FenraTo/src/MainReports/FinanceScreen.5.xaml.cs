@@ -16,12 +16,10 @@ using DevExpress.Xpf.Ribbon;
 using DevExpress.Mvvm;
 using FenraTo.MainReport;
 using FenraTo.MainReport.DebitCreditNote;
-using FenraTo.DayToDay.JVFormat;
 using FenraTo.DayToDay.CBPayment;
 using FenraTo.DayToDay.CBReceipt;
 using FenraTo.DayToDay;
 using DevExpress.Xpf.Layout.Core;
-using LDMain.ReportProxy;
 using FenraTo.AddonProxy;
 
 namespace FenraTo.MainReports

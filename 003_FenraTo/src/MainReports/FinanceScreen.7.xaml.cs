@@ -7,14 +7,10 @@ using System.Windows.Input;
 using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.LayoutControl;
-using LDMain.Model;
+using Model;
 using TalteTra;
-using SolvoRa.Report.ReportAddons;
-using SolvoRa.Report.ReportHelpers;
 using FenraTo.ReportDataProxy;
-using LDAddon.bll;
 using FenraTo.Common;
-using LDMain.AccountsModule;
 
 namespace FenraTo.MainReports
 {

@@ -18,23 +18,15 @@ using System.Windows.Media;
 using Model;
 using DevExpress.Xpf.Grid;
 
-using LDLogger;
 
 using System.Windows.Markup;
 
-using DataManager;
 
 using System.Windows.Data;
 using System.Globalization;
-using Bll;
-using LDMiscellaneous;
-using UIServices;
-using Model.My_Classes;
-using LDMessage;
 using AppControls;
 
 using FenraTo.MainReports;
-using FenraTo.MainReports.ViewModel;
 
 
 namespace FenraTo.MainReports

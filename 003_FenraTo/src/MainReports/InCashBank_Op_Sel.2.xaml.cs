@@ -8,20 +8,16 @@ using System.Windows.Input;
 
 using TalteTra;
 using FenraTo.MainReportProxy;
-using LDCoreService = LDMain.LDCoreService;
-using LDDistriButionService = LDMain.LDCoreService;
 using System.Windows.Threading;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Grid;
 using Model;
 using AppControls;
-using LD.Reports.ReportGrouping;
 
 using FenraTo.QueryDataProxy;
 using System.Reflection;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.XtraPrinting.ViewInfo;
-using Designers;
 
 namespace FenraTo.MainReports
 {

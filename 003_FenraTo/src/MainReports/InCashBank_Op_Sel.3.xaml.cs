@@ -8,7 +8,6 @@ using System.Windows.Input;
 using AppControls;
 using DevExpress.Xpf.Editors;
 using FenraTo.QueryDataProxy;
-using FenraTo.EzBusiness.Produce;
 using Model;
 using GetRegionMaster = Model.GetRegionMaster;
 

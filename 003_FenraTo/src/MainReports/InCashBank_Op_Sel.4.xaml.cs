@@ -8,21 +8,15 @@ using System.Windows;
 using System.Windows.Input;
 using System.Windows.Threading;
 using System.Collections;
-using Ld.Trans.Bll;
 using FenraTo.MainReportProxy;
 using AppControls;
-using TalteTra.Addins;
 using Model;
 
-using TalteTra.RepDes;
 
-using TalteTra.Controls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using Path = System.Windows.Shapes.Path;
 using TalteTra;
-using LDMain.Printing;
-using WELVAVEX.BaseClasses.Printing;
 namespace FenraTo.MainReports
 {
     public partial class InCashBank_Op_Sel

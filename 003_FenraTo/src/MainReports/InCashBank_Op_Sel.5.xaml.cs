@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Windows.Controls;
 using System.Windows;
-using GalnoVo;
 using AppControls;
 using DevExpress.Xpf.Editors;
 using Model;

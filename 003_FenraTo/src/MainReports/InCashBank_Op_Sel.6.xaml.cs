@@ -8,7 +8,6 @@ using System.Windows.Media.Animation;
 using DevExpress.Xpf.Editors;
 using AppControls;
 using Model;
-using LD.Models;
 using FenraTo.ReportDataProxy;
 using DevExpress.Xpf.Printing;
 using System.Windows.Forms;

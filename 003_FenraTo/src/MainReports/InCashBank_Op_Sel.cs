@@ -1,14 +1,9 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
-using LD.Model;
 using FenraTo;
-using LDMain.BaseControls;
-using LDMain.Legacy;
 using FenraTo.MainReportProxy;
-using LDMain.Properties;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.Web;
 using Model;
 using System;
 using System.Collections.Generic;

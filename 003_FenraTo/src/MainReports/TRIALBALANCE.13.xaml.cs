@@ -13,12 +13,9 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Layout;
-using LD.ExpressAddon.CommonControls;
-using LD.Model;
+using Model;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
-using BaseUtilities = LD.BaseUtilities;
-using LDConstants = LDMain.LINQData.LDConstants;
 
 namespace FenraTo.MainReports
 {

@@ -1,6 +1,5 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
-using FenraTo.Properties;
 using Model;
 using System;
 using System.Collections.Generic;
@@ -18,10 +17,7 @@ using DevExpress.XtraReports.UI;
 using DevExpress.Xpf.Core;
 using MessageBox = AppControls.MessageHelper;
 using System.Windows.Threading;
-using DataEntryAddonModules.Report;
-using static FenraTo.PelriZa.CommonFunctions;
 using System.Security.Permissions;
-using static DataEntryAddonModules.BradaLio.Settlement_Module;
 
 namespace FenraTo.MainReports
 {

@@ -10,10 +10,9 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraReports.UI;
-using LD.BLL;
 using LD.Report;
 using TalteTra;
-using LD.Model;
+using Model;
 
 namespace FenraTo.MainReports
 {

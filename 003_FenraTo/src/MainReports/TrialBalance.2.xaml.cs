@@ -16,8 +16,6 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Printing;
 using FenraTo.LDErrorWriter;
 using AppControls;
-using LDMain.Filewrite;
-using LDMain.ImportWindow;
 
 namespace FenraTo.MainReports
 {

@@ -15,7 +15,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraReports.UI;
 using DevExpress.Xpf.PdfViewer;
-using Model = WELVAVEX.MenuOptions.MainOptions;
 using System.Data;
 using DevExpress.Xpf.Grid.LookUp;
 

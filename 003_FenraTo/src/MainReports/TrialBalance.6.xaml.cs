@@ -14,7 +14,6 @@ using DevExpress.Xpf.Core;
 using DevExpress.XtraReports.UI;
 using System.Windows.Threading;
 using FenraTo.LDErrorWriter;
-using LDMain.Web;
 using System.Windows.Controls.Primitives;
 
 

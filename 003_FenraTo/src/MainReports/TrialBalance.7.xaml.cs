@@ -4,7 +4,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
-using LBase = LDMain.LanguageReference.Language;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
 using System.IO;

@@ -7,7 +7,6 @@ using System.Reflection;
 
 using AppControls;
 using FenraTo.ReportDataProxy;
-using LDMain.CommonModule;
 using Xceed.Wpf.Toolkit;
 using DevExpress.Xpf.Editors;
 using System.Diagnostics;

@@ -14,7 +14,6 @@ using System.Windows.Input;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors;
 using System.Diagnostics;
-using LDMain.Web;
 using DevExpress.Xpf.Core;
 using Microsoft.VisualBasic;
 using System.ServiceModel;

@@ -7,30 +7,21 @@ using System.Windows;
 using System.Windows.Controls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Ribbon;
-using LDMain.bllSecurity;
-using LDMain.LDBinary;
-using WELVAVEX.Helper.Global;
 using System.Windows.Markup;
 
 using System.Data.SqlClient;
 using DevExpress.Xpf.Grid;
-using WELVAVEX.Helper.clsGrid;
-using WELVAVEX.Helper;
 using FenraTo.ReportDataProxy;
-using LDMain.DataProxy;
 using FenraTo.ServiceProxy;
-using WELVAVEX.Model;
 
 using Model;
 
-using LDMain.GlobalModel;
 using System.Windows.Controls.Primitives;
 using System.Globalization;
 using System.Data.Common;
 using System.Reflection;
 
 using FenraTo.LDErrorWriter;
-using WELVAVEX.WebService;
 using System.Security;
 using System.Security.Cryptography;
 using DevExpress.Xpf.Bars;

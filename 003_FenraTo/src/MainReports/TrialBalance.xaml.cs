@@ -11,7 +11,6 @@ using DevExpress.Xpf.Grid.LookUp;
 using Model;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.LayoutControl; using System.Text;
-using LD_PreAppControls;
 using System.IO;
 using DevExpress.Xpf.Data;
 

@@ -1,11 +1,7 @@
 using AppControls;
 using DevExpress.Xpf.Printing;
-using LD.Common;
-using AldeRia.BLL;
-using FenraTo.Addon;
+using FenraTo.Common;
 using FenraTo.AddonProxy;
-using FenraTo.AddonCommonScren;
-using FenraTo.CommonBind;
 using FenraTo.MainReportProxy;
 using Model;
 using System;
@@ -16,7 +12,6 @@ using System.Reflection;
 using System.Windows;
 using System.Windows.Input;
 using System.Windows.Threading;
-using UI.DataSources.ReportService.ReportServiceClient;
 using System.Windows.Controls;
 using DevExpress.Xpf.Controls;
 

@@ -5,7 +5,6 @@ using FenraTo.ReportDataProxy;
 using System.Linq;
 using AppControls;
 using System.Globalization;
-using FenraTo.MainReport.Common;
 using TalteTra;
 using FenraTo.LDErrorWriter;
 using Model;

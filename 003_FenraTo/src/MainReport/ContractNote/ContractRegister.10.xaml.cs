@@ -6,7 +6,6 @@ using TalteTra;
 using Model;
 using System.Windows;
 using System.Windows.Controls;
-using static TalteTra.CSharpSupport;
 using DevExpress.Xpf.Printing;
 using System.Windows.Threading;
 

@@ -14,7 +14,6 @@ using DevExpress.Xpf.Editors;
 using System.Collections;
 using System.Globalization;
 using DevExpress.Xpf.Bars;
-using FenraTo.MainReport.TurnOver;
 
 namespace FenraTo.MainReport.ContractNote
 {

@@ -1,14 +1,9 @@
 using AppControls;
-using CustomsException;
 using DevExpress.Xpf.Grid;
-using LD.Model;
 using FenraTo;
 using FenraTo.AddonProxy;
-using LDMain.OrderBookService_PortInt;
-using LDMain.SysAdmin;
 using Microsoft.Win32;
 using Model;
-using Pigeons;
 using System;
 using System.Collections.Generic;
 using System.ServiceModel;

@@ -8,7 +8,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 using AppControls;
-using AppProperties;
 using DevExpress.Data;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Editors;
@@ -17,19 +16,10 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Printing;
 using FenraTo.AddonProxy;
-using LDMain.BillEntryProxy;
-using LDMain.BillModuleProxy;
-using LDMain.ClientBillEntryProxy;
-using LDMain.GeneralLedgerProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.SecurityMasterProxy;
-using LDMain.SettlementMasterProxy;
-using LDMain.TransactionProxy;
-using LDMain.UtilityMasterProxy;
 using Model;
-using AccountMasterProxy;
 using System.ServiceModel;
 
 

@@ -18,14 +18,10 @@ using TalteTra;
 
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
-using FenraTo.Web.Reports;
 
-using protobuf;
 
-using LookUpEdit = DevExpress.Xpf.Editors.LookUpEdit;
-using RepContractReg = FenraTo.Web.RepContractReg;
+using LookUpEdit = DevExpress.Xpf.Grid.LookUp.LookUpEdit;
 using TextEdit = DevExpress.Xpf.Editors.TextEdit;
-using UIHelper = AppControls.UIHelper;
 
 namespace FenraTo.MainReport.ContractNote
 {

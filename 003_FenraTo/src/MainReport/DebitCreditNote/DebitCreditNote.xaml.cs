@@ -2,9 +2,6 @@
 
 using AppControls;
 using DevExpress.Xpf.Editors;
-using JournalRegister;
-using SolvoRa.Report.Report;
-using LDMain.Web.Reports;
 using Model;
 using System;
 using System.Collections.Generic;

@@ -2,7 +2,6 @@ using AppControls;
 using DevExpress.Data;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
 using Microsoft.Win32;

@@ -3,14 +3,11 @@ using System;
 using System.Windows;
 using System.Windows.Input;
 using System.Reflection;
-using LDOutput = LDAddon.bll.output;
 using FenraTo.LDErrorWriter;
 using System.Management;
-using TalteTra.General;
+using TalteTra;
 using DevExpress.Xpf.Charts;
-using LDMain.Properties;
 using GridColumn = DevExpress.Xpf.Grid.GridColumn;
-using LDMain.LDLogs;
 using RibbonHomeTabGroups = DevExpress.Xpf.Docking.DockLayoutManager;
 
 namespace FenraTo.MainReport.PLStatement

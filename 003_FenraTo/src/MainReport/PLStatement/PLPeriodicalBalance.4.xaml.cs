@@ -17,18 +17,14 @@ using DevExpress.XtraReports.UI;
 using System.Reflection;
 using FenraTo.ReportDataProxy;
 using FenraTo.MainReportProxy;
-using LDMain.AppReportingProxy;
 using FenraTo.MainReports;
 using AppControls = AppControls;
-using System.Linq.Dynamic;
 using DevExpress.XtraPrinting;
 using DevExpress.Printing.ExportHelpers;
 using System.Diagnostics;
 using System.IO;
 using Microsoft.Win32;
 using System.Data;
-using System.Data.Linq;
-using LD.Data;
 using DevExpress.Xpf.Docking;
 
 #endregion

@@ -11,7 +11,6 @@ using System.Windows.Media.Animation;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraLayout;
-using WELVAVEX.Proxies;
 using DevExpress.XtraPrintingLinks;
 using DevExpress.Data;
 using DevExpress.Xpf.Grid;

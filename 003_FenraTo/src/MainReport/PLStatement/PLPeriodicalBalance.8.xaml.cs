@@ -11,12 +11,9 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 
 using DevExpress.Xpf;
-using FenraTo.EvnoNia;
 using Model;
-using AldeRia.bll;
 using System.Data;
 using AppControls;
-using FenraTo.TorvaNo;
 
 
 namespace FenraTo.MainReport.PLStatement

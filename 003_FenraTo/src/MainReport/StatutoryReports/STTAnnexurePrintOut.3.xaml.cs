@@ -1,14 +1,10 @@
 using System;
 using System.Windows.Controls;
-using AldeRia.bll;
-using FenraTo.Web.Reports;
-using FenraTo.MainReport.IncomeTaxComputation;
 using Model;
 using System.Linq;
 using System.Windows;
 using System.Collections.Generic;
 using System.ComponentModel;
-using FenraTo.MainReport.CommonUserControl;
 using FenraTo.CustomControl;
 using FenraTo.MainReportProxy;
 using System.IO;
@@ -17,9 +13,7 @@ using FenraTo.ReportProgressDuplexProxy;
 using Microsoft.Win32;
 using AppControls;
 using ErrorWindow = AppControls.ErrorWindow;
-using Helpers;
 
-using LD.CompanyCommon.MstCommon.Helper;
 namespace FenraTo.MainReport.StatutoryReports
 {
     public partial class STTAnnexurePrintOut : BaseControl

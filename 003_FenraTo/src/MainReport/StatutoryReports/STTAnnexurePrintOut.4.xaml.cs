@@ -11,7 +11,6 @@ using System.ServiceModel;
 using DevExpress.Xpf.Grid;
 using AppControls;
 using FenraTo.LDErrorWriter;
-using LDMain.LDUtility;
 using System.IO;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;

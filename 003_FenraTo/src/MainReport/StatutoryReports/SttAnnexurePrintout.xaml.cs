@@ -8,13 +8,11 @@ namespace FenraTo.MainReport.StatutoryReports
     using AppControls;
     using DayToDayProxy;
     using DevExpress.Xpf.Editors;
-    using LD.Model;
-    using LD.Model.Common;
+    using Model;
     using FenraTo.AddonProxy;
     using FenraTo.CustomControl;
     using FenraTo.DayToDayProxy;
     using FenraTo.MainReportProxy;
-    using LDMain.ProgressReport;
     using FenraTo.QueryDataProxy;
     using FenraTo.ReportDataProxy;
     using FenraTo.ReportProgressDuplexProxy;

@@ -10,23 +10,15 @@ namespace FenraTo.MainReport.TransactionBook {
     using System.Windows.Interop;
     using AppControls;
     using System.Windows.Threading;
-    using PrintReceipts;
-    using FenraTo.MyReportProxy;
     using FenraTo.MainReportProxy;
     using System.Windows.Controls.Primitives;
-    using FenraTo.JalbeVel;
-    using FenraTo.MyClientProxy;
     using DevExpress.Xpf.Controls;
     using Model;
     using DevExpress.Xpf.PdfViewer;
-    using LD.Model.MyParsers;
     using DevExpress.XtraPrinting;
     using System.Windows.Media.Animation;
     using DevExpress.Xpf.Charts;
     using DevExpress.XtraReports.UI;
-    using FenraTo.MyFinanceProxy;
-    using FenraTo.Web.Reports;
-    using FenraTo.MainReport.ReportProxys;
 
     public partial class TransactionBook : BaseControl {
         /// <summary>

@@ -1,7 +1,6 @@
 using AppControls;
 using System.Windows;
 using System.Windows.Controls;
-using AldeRia.bll;
 using TalteTra;
 using DevExpress.Xpf.Grid;
 

@@ -2,14 +2,11 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Windows;
-using ProxyAccess = CommonFrontEnd.DataExchange.DataExchangeClient;
 using System.Windows.Controls;
 using System.Windows.Documents;
 using System.Data.SqlClient;
 using AppControls;
 using Model;
-using CommonFrontEnd.DataExchange;
-using CommonFrontEnd.Dictionary;
 
 namespace FenraTo.MainReport.TransactionBook
 {

@@ -1,9 +1,6 @@
 using System.Collections.Generic;
-using LD.Model;
 using AppControls;
 using TalteTra;
-using static LD.Model.Exception;
-using AppControls.ExportSample;
 using System;
 using System.Windows.Controls;
 using System.Linq;

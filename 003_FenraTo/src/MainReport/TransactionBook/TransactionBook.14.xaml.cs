@@ -11,7 +11,6 @@ using Microsoft.Win32;
 using Model;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;
-using LD.Model;
 using System.Transactions;
 
 

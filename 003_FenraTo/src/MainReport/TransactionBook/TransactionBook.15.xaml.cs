@@ -22,14 +22,11 @@ using DevExpress.Xpf.Accordion;
 using DevExpress.XtraReports.UI;
 using DevExpress.Xpf.Grid;
 
-using AldeRia.bll;
 using TalteTra;
 using Model;
-using Model.Reports;
 using FenraTo;
 using FenraTo.LDErrorWriter;
 using FenraTo.DayToDayProxy;
-using FenraTo.MainReport.SEBI;
 using FenraTo.MainReportProxy;
 using Microsoft.Win32;
 using AppControls;

@@ -12,8 +12,6 @@ using Model;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.DXBinding;
-using LDMain.Report.PrintReport;
-using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss;
 using DevExpress.Xpf.PdfViewer;
 using FenraTo.CustomControl;
 using FenraTo.QuanevoData.ClientwiseDetails;

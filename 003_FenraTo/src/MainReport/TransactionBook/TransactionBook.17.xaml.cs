@@ -7,17 +7,11 @@ using System.Windows.Controls;
 using DevExpress.Xpf.Grid;
 using Model;
 using FenraTo.CustomControl;
-using Model.MainReportServiceContracts;
 using FenraTo.QuanevoData.ClientwiseDetails;
 using AppControls;
 using FenraTo.Master.FirmIncorporation;
-using FenraTo.Master.SystemSupport;
 using FenraTo.MISReports;
-using FenraTo.LAYOUT;
-using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss;
 using System.Data;
-using FenraTo.RefreshClasses;
-using WCF;
 
 namespace FenraTo.MainReport.TransactionBook
 {

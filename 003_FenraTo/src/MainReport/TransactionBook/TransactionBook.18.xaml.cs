@@ -1,4 +1,3 @@
-using LDMain.MainReportsProxy;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -9,7 +8,6 @@ using System.Windows.Input;
 using System.ServiceModel;
 using AppControls;
 using FenraTo.LDErrorWriter;
-using SolvoRa.Report;
 using DevExpress.Xpf.Controls;
 using System.Reflection;
 using MainsReport = FenraTo.MainReports;

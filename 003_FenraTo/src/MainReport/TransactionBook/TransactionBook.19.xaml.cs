@@ -1,19 +1,15 @@
 using System;
 using FenraTo.LDErrorWriter;
 using System.ServiceModel;
-using FenraTo.Web;
 
 using System.Windows;
 using AppControls;
 using DevExpress.Xpf.Editors;
-using FenraTo.Web.QueryData;
 using DevExpress.XtraPrinting;
 using System.Windows.Controls;
 using Model;
 using DevExpress.XtraReports.UI;
 using TalteTra;
-using FenraTo.Web.Reports;
-using FenraTo.Web.Reports.MISReports;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
 using System.Windows.Threading;

@@ -1,12 +1,8 @@
 using AppControls;
 using TalteTra;
-using LD.Model;
-using LD.Model.Constants;
-using LDAddon.bll;
+using Model;
 using FenraTo.DayToDayProxy;
 using FenraTo.MainReport;
-using FenraTo.MainReport.RetailBank;
-using FenraTo.MainReport.Settlement;
 using FenraTo.MainReportProxy;
 using FenraTo.MISReportProxy;
 using FenraTo.ReportDataProxy;

@@ -12,7 +12,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.LayoutControl;
 using TalteTra;
 using System.ServiceModel;
-using LD.Model;
 
 namespace FenraTo.MainReport.TransactionBook
 {

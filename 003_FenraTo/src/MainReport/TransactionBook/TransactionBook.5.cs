@@ -15,7 +15,6 @@ using DevExpress.Xpf.Grid.TreeList.Native;
 using System.Windows.Threading;
 using TalteTra;
 using AppControls;
-using FenraTo.Properties;
 
 namespace FenraTo.MainReport.TransactionBook
 {

@@ -10,8 +10,6 @@ namespace FenraTo.MainReport.TransactionBook
     using FenraTo.LDErrorWriter;
     using FenraTo.MainReportProxy;
     using FenraTo.QueryDataProxy;
-    using FenraTo.Security;
-    using FenraTo.SMS;
     using FenraTo.SystemSupportProxy;
     using Microsoft.Win32;
     using Model;

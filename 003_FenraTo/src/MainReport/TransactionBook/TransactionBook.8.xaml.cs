@@ -15,7 +15,6 @@ using System.Globalization;
 using System.Linq;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Dialogs;
-using AldeRia.bll;
 using Microsoft.Win32;
 using DevExpress.Xpf.Grid.Printing;
 using DevExpress.XtraPrinting;
@@ -23,11 +22,8 @@ using DevExpress.XtraReports.Parameters;
 using System.ServiceModel;
 using Model;
 using DevExpress.Xpf.Printing;
-using SolvoRa.DayToDayProxy;
 using FenraTo.MISReportProxy;
 using System.IO;
-using BasicSetup;
-using MISReports.MISReport;
 #endregion
 
 namespace FenraTo.MainReport.TransactionBook

@@ -2,10 +2,9 @@ using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using LD.Model;
+using Model;
 using System;
 using System.Windows;
-using static AppControls.AppMessage;
 
 namespace FenraTo.MainReport.TransactionBook
 {
