@@ -24,7 +24,7 @@ using System.Windows.Media.Animation;
 
 namespace FenraTo.MainReport
 {
-    public partial class BankRecoSummary : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+    public partial class BankRecoSummary : BaseControl, IBaseControl
     {
         private MainReportProxy.MainReportsServiceClient _MainReportProxy;
         private FenraTo.DayToDayProxy.DayToDayServiceClient loWebSrv;

@@ -574,7 +574,7 @@ namespace FenraTo.MainReport
 			if (cboSlctOtput.ComboSelectedIndex != 2)
 			{
 				mClient = ServiceFactory.CreateMainReportsClient();
-				mClient.getDosCBankStatementCompleted += new EventHandler<getDosCBankStatementCompletedEventArgs>(mDos_getDosCBankStatementCompleted);
+				mClient.getDosCBankStatementCompleted += new EventHandler<FenraTo.MainReportProxy.getDosCBankStatementCompletedEventArgs>(mDos_getDosCBankStatementCompleted);
 				mClient.getDosCBankStatementAsync(poName, Convert.ToDateTime(dtxtStart.DisplayText), Convert.ToDateTime(dtxtEnd.DisplayText), Convert.ToDouble(ntxtDebitMargin.EditValue), prChoice, chkIsCMS.IsChecked == false && chkIsCMS.IsChecked.HasValue ? "Bank" : "CMS", prTo, copies, CurrentCompany.Telnofen, cboSlctOtput.TextFileName,PreFinancialYear);
 				IsLoading = true;
 				dxBillPrint.Close();
@@ -639,12 +639,12 @@ namespace FenraTo.MainReport
 			}
 		}
 
-		void mDos_getDosCBankStatementCompleted(object sender, getDosCBankStatementCompletedEventArgs e)
+		void mDos_getDosCBankStatementCompleted(object sender, FenraTo.MainReportProxy.getDosCBankStatementCompletedEventArgs e)
 		{
 			try
 			{
 				IsLoading = false;
-				mClient.getDosCBankStatementCompleted -= new EventHandler<getDosCBankStatementCompletedEventArgs>(mDos_getDosCBankStatementCompleted);
+				mClient.getDosCBankStatementCompleted -= new EventHandler<FenraTo.MainReportProxy.getDosCBankStatementCompletedEventArgs>(mDos_getDosCBankStatementCompleted);
 				if (DeCompressor.ErrorHandle(e.Error))
 				{
 						if (e.Result != null)
@@ -708,7 +708,7 @@ namespace FenraTo.MainReport
 				// controls that are nulled below.
 				mClient.getCashBankStatDetailCompleted -= new EventHandler<getCashBankStatDetailCompletedEventArgs>(mClient_getCashBankStatDetailCompleted);
 				mClient.getCashBankStatRefreshCompleted -= new EventHandler<getCashBankStatRefreshCompletedEventArgs>(mClient_getCashBankStatRefreshCompleted);
-				mClient.getDosCBankStatementCompleted -= new EventHandler<getDosCBankStatementCompletedEventArgs>(mDos_getDosCBankStatementCompleted);
+				mClient.getDosCBankStatementCompleted -= new EventHandler<FenraTo.MainReportProxy.getDosCBankStatementCompletedEventArgs>(mDos_getDosCBankStatementCompleted);
 				mClient.Abort();
 				mClient = null;
 			}

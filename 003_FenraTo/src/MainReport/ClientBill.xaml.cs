@@ -901,7 +901,7 @@ namespace FenraTo.MainReport
                     }
                 }
 
-                objClient.getBillsummaryInformationCompleted += new EventHandler<getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
+                objClient.getBillsummaryInformationCompleted += new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
                 objClient.getBillsummaryInformationAsync(tnTotalCount, lcDateRange, tnCallFrom, lcCallFrom, tnTreatasfamily, tnEndVallan, tcOOwncode, lddStarttransdate, lddEndtransdate, OptionType, "Grid");
 
                 //END
@@ -2168,7 +2168,7 @@ namespace FenraTo.MainReport
                 lddStarttransdate = DateTime.ParseExact(Helper.year4Dig(dtTransaction.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                 lddEndtransdate = DateTime.ParseExact(Helper.year4Dig(dtTransaction.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
 
-                objClient.getBillsummaryInformationCompleted += new EventHandler<getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
+                objClient.getBillsummaryInformationCompleted += new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
                 objClient.getBillsummaryInformationAsync(tnTotalCount, lcDateRange, tnCallFrom, lcCallFrom, tnTreatasfamily, tnEndVallan, tcOOwncode, lddStarttransdate, lddEndtransdate, OptionType, "Grid");
 
                 //END
@@ -2194,14 +2194,14 @@ namespace FenraTo.MainReport
             }
         }
 
-        void objClient_getBillsummaryInformationCompleted(object sender, getBillsummaryInformationCompletedEventArgs e)
+        void objClient_getBillsummaryInformationCompleted(object sender, FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs e)
         {
             try
             {
                 txtAccCode.IsReadOnly = false;
                 txtAccCode.IsEnabled = true; 
 
-                objClient.getBillsummaryInformationCompleted -= new EventHandler<getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
+                objClient.getBillsummaryInformationCompleted -= new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
                 _listBillSum = new List<CashTransactionSegSC>();
 
                 if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<CashTransactionSegSC>>(e.Result, out _listBillSum, true, "", ""))
@@ -2598,7 +2598,7 @@ namespace FenraTo.MainReport
             {
                 objClient.getCashSegmentCumulCompleted -= new EventHandler<getCashSegmentCumulCompletedEventArgs>(objClient_getCashSegmentCumulCompleted);
                 objClient.getCashSegClientListCompleted -= new EventHandler<getCashSegClientListCompletedEventArgs>(objClient_getCashSegClientListCompleted);
-                objClient.getBillsummaryInformationCompleted -= new EventHandler<getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
+                objClient.getBillsummaryInformationCompleted -= new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
                 objClient.getTransactionsCompleted -= new EventHandler<getTransactionsCompletedEventArgs>(objClient_getTransactionsCompleted);
                 objClient.Abort();
                 objClient = null;
@@ -2614,7 +2614,7 @@ namespace FenraTo.MainReport
             if (objClient != null)
             {
                 objClient.getCashSegClientListCompleted -= new EventHandler<getCashSegClientListCompletedEventArgs>(objClient_getCashSegClientListCompleted);
-                objClient.getBillsummaryInformationCompleted -= new EventHandler<getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
+                objClient.getBillsummaryInformationCompleted -= new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
                 objClient.getCashSegClientListCompleted -= new EventHandler<getCashSegClientListCompletedEventArgs>(objClient_getCashSegClientListCompleted);
                 objClient.getCashSegmentCumulCompleted -= new EventHandler<getCashSegmentCumulCompletedEventArgs>(objClient_getCashSegmentCumulCompleted);
                 objClient.Abort();

@@ -103,7 +103,7 @@ namespace FenraTo.MainReport
                     llcmd = 10;
                 if (SingleHeaderCont == 1)
                     llcmd = 0;
-                var mkg = ((AldeRia.App)Application.Current).lcLicVal;
+                var mkg = ((FenraTo.App)Application.Current).lcLicVal;
                 // The 2111 passed with this history entry is a code the add-on service receives as
                 // is.
                 _proxyaddon.OptionHistoryAsync("Main Report", "Main Report-Contract Details - Merge Contract PDF Start", 2111);

@@ -419,7 +419,7 @@ namespace FenraTo.MainReport
 
                 digital.AddReportsData(mlistDematHoldings, listreport[3].ReportCode, listreport[3].ReportName);
                 _loReportProgressServiceClient = ServiceFactory.CreateReportProgressServiceClient();
-                _loReportProgressServiceClient.getWindowRptdemattransCompleted += new EventHandler<getWindowRptdemattransCompletedEventArgs>(_loReportProgressServiceClient_getWindowRptdemattransCompleted);
+                _loReportProgressServiceClient.getWindowRptdemattransCompleted += new EventHandler<FenraTo.ReportProgressDuplexProxy.getWindowRptdemattransCompletedEventArgs>(_loReportProgressServiceClient_getWindowRptdemattransCompleted);
                 // The three output-type values come from the export result and are passed on in
                 // order; there must be at least three.
                 _loReportProgressServiceClient.getWindowRptdemattransAsync("All", fromdt, todt, dematconfstatmnt, e.p_OutputType[0], e.p_OutputType[1], e.p_OutputType[2], false);
@@ -481,7 +481,7 @@ namespace FenraTo.MainReport
             // Index 3 stands for demat holdings in both listreport and pdfStatuslist.
             digital.UpdateData(lstReports, listreport[3].ReportCode);
         }
-        private void _loReportProgressServiceClient_getWindowRptdemattransCompleted(object sender, getWindowRptdemattransCompletedEventArgs e)
+        private void _loReportProgressServiceClient_getWindowRptdemattransCompleted(object sender, FenraTo.ReportProgressDuplexProxy.getWindowRptdemattransCompletedEventArgs e)
         {
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error))

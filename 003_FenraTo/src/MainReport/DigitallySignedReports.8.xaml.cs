@@ -29,24 +29,7 @@ namespace FenraTo.MainReport
         private modDigitallySignedReportsparam param { get; set; }
         private List<Reportdetails> listreport { get; set; }
         object dailymultidata = new object();
-        private object multidata;
-        List<getSettlementMaster> _ListFilled;
-        DateTime passingdate;
 
-        private string[] _Exchanges;
-        List<object> multiDailydata;
-        bool mergeclicked = false;
-        bool mutualclicked = false;
-        bool GSTclicked = false;
-        int tnEnableclearcorp = 0;
-        bool Formloadcalled = false;
-        private List<getSettlementMaster> lstStlemntMstr = new List<getSettlementMaster>();
-        private List<getSettlementMaster> lstStlemntMstrpass = new List<getSettlementMaster>();
-        private List<getSettlementMaster> lstStlemntMstrClientBill = new List<getSettlementMaster>();
-        private List<getSettlementMaster> lstStlemntMstrIntlMargn = new List<getSettlementMaster>();
-        private List<getSettlementMaster> lstStlemntMstrpassmain = new List<getSettlementMaster>();
-        private string PreviousCall;
-        MainReportsServiceClient loMainWebSrv;
 
         #endregion Private Variable Defenition
 
@@ -293,7 +276,6 @@ namespace FenraTo.MainReport
             }
         }
 
-        private string exch;
         /// <summary>
         /// Joins lstStlemntMstrpassmain into "EXCH - GROUP - VALLAN;" entries, the format
         /// PrepareExchangeOption splits on. For example NSE, N, 123 gives "NSE - N - 123;".
@@ -307,7 +289,6 @@ namespace FenraTo.MainReport
             }
 
         }
-        private string strInnerQuery;
         /// <summary>
         /// Builds an OR-joined filter over exchange, group and vallan for the table alias given;
         /// the alias is compared case-insensitively. The result is also kept in strInnerQuery.

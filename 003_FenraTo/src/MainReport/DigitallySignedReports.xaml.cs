@@ -84,7 +84,6 @@ namespace FenraTo.MainReport
         #region DailyStatguments
 
         private DateTime dailydt;
-        private object dailymultidata;
 
         DuplexExportStatus DuplexExpStatus = new DuplexExportStatus();
         DuplexExportStatus DuplexExpStatusNCDX = new DuplexExportStatus();

@@ -28,7 +28,6 @@ using System.Globalization;
 using System.Text;
 using TalteTra;
 using MISReport = FenraTo.MISReportProxy.MISReportsServiceClient;
-using QueryData = FenraTo.QueryDataProxy.QuanevoDataServiceClient;
 using ActionControl = AppControls.ActionControl;
 using OptionHistory = FenraTo.AddonProxy.AddonServiceClient;
 using DevExpress.Xpf.Layout.Core;
@@ -39,6 +38,7 @@ using Xceed.Wpf.Toolkit;
 using System.Windows.Interactivity;
 using System.Windows.Markup;
 using System.Xaml;
+using tblld = Model.tblld;
 namespace FenraTo.MainReport
 {
     public partial class FinanceDematConfirmation : BaseControl, IBaseControl
@@ -53,7 +53,7 @@ namespace FenraTo.MainReport
             set { _mlist = value; }
         }
         MainReportsServiceClient loWebSrv = null;
-        QueryData mClient = null;
+        QuanevoDataServiceClient mClient = null;
         MyServiceClient _ReportProxy = null;
         MainReportsServiceClient objMainReport = null;
         ReportProgressServiceClient _ReportProgressDuplexProxy = null;
@@ -768,12 +768,12 @@ namespace FenraTo.MainReport
         }
 
 
-        void _ReportProxy_getWindowRptdemattransCompleted(object sender, getWindowRptdemattransCompletedEventArgs e)
+        void _ReportProxy_getWindowRptdemattransCompleted(object sender, FenraTo.ReportDataProxy.getWindowRptdemattransCompletedEventArgs e)
         {
             try
             {
                 IsLoading = false;
-                _ReportProxy.getWindowRptdemattransCompleted -= new EventHandler<getWindowRptdemattransCompletedEventArgs>(_ReportProxy_getWindowRptdemattransCompleted);
+                _ReportProxy.getWindowRptdemattransCompleted -= new EventHandler<FenraTo.ReportDataProxy.getWindowRptdemattransCompletedEventArgs>(_ReportProxy_getWindowRptdemattransCompleted);
                 if (!DeCompressor.ErrorHandle(e.Error)) return;
                 if (!pdf)
                 {

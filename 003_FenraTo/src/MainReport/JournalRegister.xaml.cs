@@ -215,7 +215,7 @@ namespace FenraTo.MainReport
                 ErrorWindow.Result res = MessageHelper.Show("Do you want to Save record ?", "Record Store", MsgBoxBtnType.YesNo);
                 if (res == ErrorWindow.Result.Yes)
                 {
-                    byte[] serialized = FenraTo.ServerSerialization.Client.Serialize(_Budget);
+                    byte[] serialized = ServerSerialization.Client.Serialize(_Budget);
                     byte[] reducedArray = DeCompressor.GetCompressedByteArray(serialized);
                     objUploader = new Uploader(string.Empty, reducedArray);
                     objUploader.FileUploadCompleted += new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(objUploader_FileUploadCompleted);
@@ -1285,7 +1285,7 @@ namespace FenraTo.MainReport
         {
             mClient.getJournalRegisterCompleted -= new EventHandler<getJournalRegisterCompletedEventArgs>(mClient_getJournalRegisterCompleted);
             IsLoading = false;
-            List<FenraTo.Model.ListContainer> _listContainer = null;
+            List<Model.ListContainer> _listContainer = null;
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") && (DeCompressor.Execute(e.Result, out _listContainer, true, "", "")))
             {
 

@@ -26,36 +26,12 @@ namespace FenraTo.MainReport
     public partial class MTFStockMovement : BaseControl, IBaseControl
     {
         #region Object Declarations
-        List<getMTFStockMovement> _mtfList;
-        WebClient DownloadEngine;
         List<getactivedpcode> lstdpcodelst;        
-        List<getShortcutsdefinition2> lstShortcutInfo;
-        List<getActiveclient> listcandp;
-        List<getProductlisttable> listProductDet;
-        List<getClientlisttable> listcanclient;
-        List<Addonbank> listcanclibank;
-        List<getsentransfer1> mlist;
-        List<getApplclient1> _listClient;
-        List<getApplclient2> lstdealer, _listclient;
-        SystemSupportClient _mClient;
-        rmscatlookuptable objrmslookup = new rmscatlookuptable();
         IList<ServiceIpoDealerdef> oDealerlist = new List<ServiceIpoDealerdef>();
-        MasterClient _master;
         ExchangeMasterClient _exchMasterclient;
-        LoDataClient lodata;
-        AddonClient loaddonpro;
-        QueryClient loqwry;
-        DayToDayClient mClient;
-        getMTFStockMovement mtfstock;
         DevExpress.Xpf.Printing.PrintableControlLink link;
         DevExpress.XtraPrinting.CompositeLink compositeLink;
         byte[] lczipfile;
-        string lczipfilename;
-        SMSDetaillParam vmodSMSDetailReportparam;
-        System.Windows.Threading.DispatcherTimer _Timer;
-        SolvoRa.Report.XtraMFTStockMovement ctrl;
-        SolvoRa.Report.XtraMFTStockMovementAgreggate ctrl1;
-        CheckEdit chkEntireClients;
         #endregion
 
         #region IDisposible Member

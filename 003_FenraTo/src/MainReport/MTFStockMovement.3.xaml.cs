@@ -29,23 +29,9 @@ namespace FenraTo.MainReport
 
         #region Global Variable
 
-        List<CLDetMasterSC> _listPoanonpoaclient;
-        Boolean blfocus = false;
-        private MainReportProxy.MainReportsServiceClient mClient1;
-        private MasterProxy.MasterServiceClient _master;
-        string lcNseTranferfile = "";
-        List<getSettlementMaster> _listSettlementEntity;
-        List<tbllds> lstShortcutInfo = new List<tbllds>();
-        List<ListContainer> mlist;
-        bool refclick = false;
-        bool lbFileImport = false;
 
-        List<getClientlisttable> _listclient;
 
-        private OpenFileDialog objDialog;
-        Uploader oUpload;
 
-        string tcoptionname = "";
 
         #endregion Global Variable
 

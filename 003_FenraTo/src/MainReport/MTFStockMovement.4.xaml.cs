@@ -181,7 +181,6 @@ namespace FenraTo.MainReport
 
 
         }
-        string lcPrintOptSelected = string.Empty;
         void BtnBasic_PrintClick()
         {
             lcPrintOptSelected = string.Empty;

@@ -501,9 +501,9 @@ namespace FenraTo.MainReport
             return lcFormatted;
         }
 
-        private void loaddonpro_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        private void loaddonpro_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            loaddonpro.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(loaddonpro_GetRolesDetailsCompleted);
+            loaddonpro.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(loaddonpro_GetRolesDetailsCompleted);
             if (e.Error != null)
                 MessageHelper.Show(e.Error);
             else if (e.Result != null && e.Result.Count > 0)

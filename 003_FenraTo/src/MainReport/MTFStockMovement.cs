@@ -355,18 +355,16 @@ namespace FenraTo.MainReport
             {
                 // Exceptions are only logged, so the popup may stay open and IsLoading may stay
                 // set if the failure happens before those lines run.
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion "search"
 
-        RadioButton ctrl;
         private void chkUDS_LostFocus(object sender, RoutedEventArgs e)
         {
             ctrl = (RadioButton)sender;
             ctrl.BorderBrush = new SolidColorBrush(Colors.Transparent);
         }
-        RadioButton ctrl1;
         private void chkUDS_GotFocus(object sender, RoutedEventArgs e)
         {
             ctrl1 = (RadioButton)sender;

@@ -24,65 +24,13 @@ namespace FenraTo.MainReport
     /// <summary>
     /// Interaction logic for MTFStockMovement.xaml
     /// </summary>
-    public partial class MTFStockMovement : BaseControl, IBaseControl, System.Windows.Markup.IStyleConnector
+    public partial class MTFStockMovement : BaseControl, IBaseControl
     {
-        DevExpress.Xpf.Core.DXWindow dxBillPrint = null;
-        UsrPrintOption usrPrintOption = null;
 
-        List<CLDetMasterSC> molist = new List<CLDetMasterSC>();
-        List<AppControls.tbllds> _listReoprtOutputType = null;
-        List<CLDetMasterSC> _listPoanonpoaclient = null;
-        string lcPrintOptSelected = string.Empty;
-        List<ListContainer> _listContainer = null;
-        System.Collections.Generic.List<Model.EmailLogSC> lstEmailLogGrid = null;
-        string tcpoaflag = string.Empty;
-        List<string> lopoaflag = new List<string>();
-        bool blfocus = false;
-        DuplexExportStatus DuplexExpStatus = new DuplexExportStatus();
-        Microsoft.Win32.OpenFileDialog fileDialog = null;
-        ProgressWindow _ReportStatus = null;
-        CommonServiceClient _mClient = null;
-        System.Windows.Threading.DispatcherTimer _Timer = null;
-        CommonServiceClient mClient = null;
-        string lodata = null;
-        IReportClient _ProxyReport = null;
-        FenraTo.MainReportProxy.MainReportsServiceClient mClient1 = null;
-        MasterServiceClient _master = null;
-        dealerranking vparam = new dealerranking();
-        List<tbllds> list = new List<tbllds>();
-        List<ListContainer> mlistClient = null;
-        UsrBillPrintOptions usrBillPrintOption = null;
-        DevExpress.Xpf.Core.DXWindow dxZoom = new DevExpress.Xpf.Core.DXWindow();
-        string tcClientCode = string.Empty;
-        string lcNseTranferfile = string.Empty;
-        List<getSettlementMaster> _listSettlementEntity = new List<getSettlementMaster>();
-        DevExpress.Xpf.Core.DXWindow dxWindow = null;
-        clstableselect selectstring = null;
-        PrintOptionsSC _PrintOptionsSC = new PrintOptionsSC();
-        List<Model.PledgeeDetails> _listPledgeeDetails = new List<PledgeeDetails>();
-        List<Model.DPDetailsSC> _listDPCOde = new List<DPDetailsSC>();
-        List<Model.poanonpoaflag> listpoa = new List<poanonpoaflag>();
-        LDAddonDownloadProp loaddonpro = null;
-        ClientServiceClient _mainobj = null;
-        QueryDataClient loqwry = null;
-        List<mtfstockmovement> _mtfList = new List<mtfstockmovement>();
-        List<tbllds> lstShortcutInfo = new List<tbllds>();
-        private List<candp> listcandp = new List<candp>();
-        private List<ProductDet> listProductDet = new List<ProductDet>();
-        private List<canclient> listcanclient = new List<canclient>();
-        private List<canclibank> listcanclibank = new List<canclibank>();
 
-        List<livestatic> liststat1 = new List<livestatic>();
-        List<livestatic> liststat4 = new List<livestatic>();
-        List<livestatic> liststat2 = new List<livestatic>();
-        List<livestatic> liststat3 = new List<livestatic>();
-        List<ListContainer> mlist = new List<ListContainer>();
-        List<Model.getClientlisttable> _listClient = new List<getClientlisttable>();
 
-        List<Model.poanonpoaflag> _listfinalPoaNonpoa = new List<poanonpoaflag>();
         public UsrBillPrintOptions UsrBillPrintOpt
         {get;set;}
-        mtfstockmovement mtfstock = null;
         /// <summary>
         /// Sets up one shared screen for many reports. The menu name passed in picks which filters,
         /// grids, buttons and service calls are active, so adding a report means adding a branch

@@ -69,7 +69,7 @@ namespace FenraTo.MainReport
         private void CheckRole()
         {
             mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-            mOptionHistory.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+            mOptionHistory.GetRolesDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
             mOptionHistory.GetRolesDetailsAsync("POSITIONSQUAREOFF", "", "");
         }
 
@@ -323,11 +323,11 @@ namespace FenraTo.MainReport
 
         # region Complete(s)
 
-        void mOptionHistory_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void mOptionHistory_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
             // The role check runs once per screen, so the handler detaches before reading the
             // result.
-            mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+            mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
             if (e.Error != null)
                 MessageHelper.Show(e.Error);
             else if (e.Result != null && e.Result.Count > 0)
@@ -432,7 +432,7 @@ namespace FenraTo.MainReport
             if (mOptionHistory != null)
             {
                 mOptionHistory.Abort();
-                mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+                mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
                 mOptionHistory = null;
             }
 

@@ -223,7 +223,7 @@ namespace FenraTo.MainReport
             IsLoading = true;
             if (MainReportProxy == null)
                 MainReportProxy = ServiceFactory.CreateMainReportsClient();
-            MainReportProxy.GetExchangeDetailsCompleted += new EventHandler<GetExchangeDetailsCompletedEventArgs>(MainReportProxy_GetExchangeDetailsCompleted);
+            MainReportProxy.GetExchangeDetailsCompleted += new EventHandler<FenraTo.MainReportProxy.GetExchangeDetailsCompletedEventArgs>(MainReportProxy_GetExchangeDetailsCompleted);
             MainReportProxy.GetExchangeDetailsAsync(null);
         }
 
@@ -725,15 +725,15 @@ namespace FenraTo.MainReport
             mSearchBox.ItemsSource = null;
             mSearchBox.GridControl.ShowLoadingPanel = true;
             mClient = ServiceFactory.CreateSystemSupportClient();
-            mClient.getClientListCompleted += new EventHandler<getClientListCompletedEventArgs>(mClient_getClientListCompleted);
+            mClient.getClientListCompleted += new EventHandler<FenraTo.SystemSupportProxy.getClientListCompletedEventArgs>(mClient_getClientListCompleted);
             mClient.getClientListAsync(((MySearchEdit)sender).Name);
             Searchrecord();
 
         }
-        private void mClient_getClientListCompleted(object sender, getClientListCompletedEventArgs e)
+        private void mClient_getClientListCompleted(object sender, FenraTo.SystemSupportProxy.getClientListCompletedEventArgs e)
         {
             mSearchBox.GridControl.ShowLoadingPanel = false;
-            mClient.getClientListCompleted -= new EventHandler<getClientListCompletedEventArgs>(mClient_getClientListCompleted);
+            mClient.getClientListCompleted -= new EventHandler<FenraTo.SystemSupportProxy.getClientListCompletedEventArgs>(mClient_getClientListCompleted);
             listClient = new List<getClientlisttable>();
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out listClient))
             {
@@ -872,7 +872,7 @@ namespace FenraTo.MainReport
                 if (listClient.Count == 0)
                 {
                     mClient = ServiceFactory.CreateSystemSupportClient();
-                    mClient.getClientListCompleted += new EventHandler<getClientListCompletedEventArgs>(mClient_getClientListCompleted);
+                    mClient.getClientListCompleted += new EventHandler<FenraTo.SystemSupportProxy.getClientListCompletedEventArgs>(mClient_getClientListCompleted);
                     mClient.getClientListAsync(((MySearchEdit)sender).Name);
                 }
                 else
@@ -1224,10 +1224,10 @@ namespace FenraTo.MainReport
         }
         #endregion
         #region MainReportProxy_GetExchangeDetailsCompleted
-        void MainReportProxy_GetExchangeDetailsCompleted(object sender, GetExchangeDetailsCompletedEventArgs e)
+        void MainReportProxy_GetExchangeDetailsCompleted(object sender, FenraTo.MainReportProxy.GetExchangeDetailsCompletedEventArgs e)
         {
             IsLoading = false;
-            MainReportProxy.GetExchangeDetailsCompleted -= new EventHandler<GetExchangeDetailsCompletedEventArgs>(MainReportProxy_GetExchangeDetailsCompleted);
+            MainReportProxy.GetExchangeDetailsCompleted -= new EventHandler<FenraTo.MainReportProxy.GetExchangeDetailsCompletedEventArgs>(MainReportProxy_GetExchangeDetailsCompleted);
             if (e.Error == null)
             {
                 List<getExchangemaster> _exch = null;
@@ -1458,7 +1458,7 @@ namespace FenraTo.MainReport
             {
                 MainReportProxy.Abort();
                 MainReportProxy.getPrintingChargesMasterCompleted -= new EventHandler<getPrintingChargesMasterCompletedEventArgs>(MainReportProxy_getPrintingChargesMasterCompleted);
-                MainReportProxy.GetExchangeDetailsCompleted -= new EventHandler<GetExchangeDetailsCompletedEventArgs>(MainReportProxy_GetExchangeDetailsCompleted);
+                MainReportProxy.GetExchangeDetailsCompleted -= new EventHandler<FenraTo.MainReportProxy.GetExchangeDetailsCompletedEventArgs>(MainReportProxy_GetExchangeDetailsCompleted);
                 MainReportProxy.createjvformatCompleted -= new EventHandler<createjvformatCompletedEventArgs>(MainReportProxy_createjvformatCompleted);
                 MainReportProxy.getprintingchrgdetCompleted -= new EventHandler<getprintingchrgdetCompletedEventArgs>(MainReportProxy_getprintingchrgdetCompleted);
                 MainReportProxy.jvforReversalfinCompleted -= new EventHandler<jvforReversalfinCompletedEventArgs>(MainReportProxy_jvforReversalfinCompleted);
@@ -1494,7 +1494,7 @@ namespace FenraTo.MainReport
             }
             if (mClient != null)
             {
-                mClient.getClientListCompleted -= new EventHandler<getClientListCompletedEventArgs>(mClient_getClientListCompleted);
+                mClient.getClientListCompleted -= new EventHandler<FenraTo.SystemSupportProxy.getClientListCompletedEventArgs>(mClient_getClientListCompleted);
                 mClient = null;
             }
             cTxtDivDrAcc.SearchClicked -= new EventHandler<SimpleSearchEditArgs>(cTxtDivDrAcc_SearchClicked);

@@ -1475,7 +1475,7 @@ namespace FenraTo.MainReport
                     else
                     {
                         IsLoading = true;
-                        objMainReport.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
+                        objMainReport.getClientlisttableCompleted += new EventHandler<FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
                         objMainReport.getClientlisttableAsync(Action, 0, string.Empty, "FIBSACCT", tcClientCode, tcClientname, "Oracle", false);
                     }
                 }
@@ -1616,9 +1616,9 @@ namespace FenraTo.MainReport
         }
 
 
-        private void objMainReport_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        private void objMainReport_getClientlisttableCompleted(object sender, FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs e)
         {
-            objMainReport.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
+            objMainReport.getClientlisttableCompleted -= new EventHandler<FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
             IsLoading = false;
 
             if (DeCompressor.ErrorHandle(e.Error, "", null, "")
@@ -1881,7 +1881,7 @@ namespace FenraTo.MainReport
             {
                 objMainReport.Abort();
                 objMainReport.getClientlisttableCompleted -=
-                    new EventHandler<getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
+                    new EventHandler<FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
                 objMainReport.getSubFinClientlisttableCompleted -= new EventHandler<getSubFinClientlisttableCompletedEventArgs>(objMainReport_getSubFinClientlisttableCompleted);
                 objMainReport = null;
             }

@@ -24,6 +24,7 @@ using FenraTo.ReportProgressDuplexProxy;
 using FenraTo.CustomControl;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Grid;
+using tblld = Model.tblld;
 
 namespace FenraTo.MainReports
 {

@@ -49,7 +49,7 @@ namespace FenraTo.MainReports
                         mWindowRep = ServiceFactory.CreateMyReportsClient();
                         // A new client is created on every OK click, so each handler is attached
                         // to a fresh proxy and fires once per request rather than accumulating.
-                        mWindowRep.getCashBankSummarySCCompleted += new EventHandler<getCashBankSummarySCCompletedEventArgs>(mWindowRep_getCashBankSummarySCCompleted);
+                        mWindowRep.getCashBankSummarySCCompleted += new EventHandler<FenraTo.ReportDataProxy.getCashBankSummarySCCompletedEventArgs>(mWindowRep_getCashBankSummarySCCompleted);
                         // The service flag is the inverse of the checkbox state: 1 in nchkEntExch
                         // becomes 0 in tnParticularexchange, and any other value becomes 1.
                         if (nchkEntExch == 1) tnParticularexchange = 0; else tnParticularexchange = 1;

@@ -18,12 +18,12 @@ namespace FenraTo.MainReports
     /// </summary>
     public partial class InCashBank_Op_Sel : AppControls.BaseControl, AppControls.IBaseControl
     {
-        private void objQuanevo_getCashBankSummarySCCompleted(object sender, getCashBankSummarySCCompletedEventArgs e)
+        private void objQuanevo_getCashBankSummarySCCompleted(object sender, FenraTo.QueryDataProxy.getCashBankSummarySCCompletedEventArgs e)
         {
             IsLoading = false;
             // The handler detaches itself on first completion, so a later request has to attach it
             // again before calling the service, or its result will not reach this method.
-            objQuanevo.getCashBankSummarySCCompleted -= new EventHandler<getCashBankSummarySCCompletedEventArgs>(objQuanevo_getCashBankSummarySCCompleted);
+            objQuanevo.getCashBankSummarySCCompleted -= new EventHandler<FenraTo.QueryDataProxy.getCashBankSummarySCCompletedEventArgs>(objQuanevo_getCashBankSummarySCCompleted);
             IsLoading = false;
             if (e.Result != null)
             {

@@ -24,66 +24,6 @@ namespace FenraTo.MainReports
 	/// </summary>
 	public partial class TrialBalance : BaseControl, IBaseControl
 	{
-		#region Variable Declarations
-
-		#region Service Declaration
-		
-		FenraTo.MainReportProxy.MainReportClient loWebSrv = new FenraTo.MainReportProxy.MainReportClient();
-		FenraTo.ReportDataProxy.ReportDataClient loRptSrv = new FenraTo.ReportDataProxy.ReportDataClient();
-
-		#endregion
-
-		#region Variable Declaration
-
-		private static ArrayList mOptionHistory = null;
-
-		private MainMenuControl MainMenu = null;
-		private string MenuName = null;
-
-		private int nAspUniqueId;
-
-		private LookUpEdit leBranch;
-		private LookUpEdit leRegion;
-		
-		private ComboBoxEdit cbcReport;
-		private ComboBoxEdit cboOutPut;
-		private SortedList _lcSortedList;
-		private string Ecode2;
-
-		private List<string> mList;
-		private List<string> lstcboFirmSelection;
-
-		private string TrialBalancePrintFile;
-
-		//evaluate module use for exe
-		private Evaluate.Evaluate _leval;
-
-		private TableView dGrid;
-
-		private SummaryClient loSum;
-		private MainReportClient lo;
-
-		// Screen Reading
-		public RepoWndConverter sRepWndTrialBlScr = new RepoWndConverter();
-
-		// Shortcut List
-		private List<ShortcutInfo> lstShortcutInfo;
-		
-		public Popup TrialBalanceFile = null;
-		IDbModel model;
-		//grid required variables
-		GridControl grdColumnGenerate = null;
-        GridControl grConGrpTrialBalance = null;
-
-		dynamic edit;
-		private static IEnumerable<dynamic> _getsource;
-		#endregion
-		
-		#region shortcut keys & Configuration Settings
-		protected bool _CtrlPressed = false;
-		#endregion
-
-		#endregion Variable Declarations
 
 		#region Dispose
 

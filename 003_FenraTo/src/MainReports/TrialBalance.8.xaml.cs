@@ -21,7 +21,7 @@ namespace FenraTo.MainReports
     public partial class TrialBalance : BaseControl, IBaseControl
     {
         //event handler to get report summary data
-        private void loRptSrv_getFinancialsummaryCompleted(object sender, getFinancialsummaryCompletedEventArgs e)
+        private void loRptSrv_getFinancialsummaryCompleted(object sender, FenraTo.ReportDataProxy.getFinancialsummaryCompletedEventArgs e)
         {
             // Runs when the financial-summary call completes. The busy indicator, timer and filter
             // controls are reset before the result is inspected, so the screen is usable again

@@ -42,7 +42,7 @@ namespace FenraTo.MainReports
         /// and timer are reset first, so the screen is usable again even if the report build below
         /// throws.
         /// </summary>
-        void loRptSrv_getMultiFirmTrialCompleted(object sender, getMultiFirmTrialCompletedEventArgs e)
+        void loRptSrv_getMultiFirmTrialCompleted(object sender, FenraTo.ReportDataProxy.getMultiFirmTrialCompletedEventArgs e)
         {
             try
             {
@@ -183,7 +183,7 @@ namespace FenraTo.MainReports
             }
         }
 
-        void loWebSrv_getFinforSummaryCompleted(object sender, getFinforSummaryCompletedEventArgs e)
+        void loWebSrv_getFinforSummaryCompleted(object sender, FenraTo.MainReportProxy.getFinforSummaryCompletedEventArgs e)
         {
             try
             {
@@ -247,7 +247,7 @@ namespace FenraTo.MainReports
         /// Runs when the financial summary load returns. It writes the end time to the
         /// "Trialballog" file before anything else, so the time is logged even if processing fails.
         /// </summary>
-        void loWebSrv_getFinancialsummaryCompleted(object sender, getFinancialsummaryCompletedEventArgs e)
+        void loWebSrv_getFinancialsummaryCompleted(object sender, FenraTo.MainReportProxy.getFinancialsummaryCompletedEventArgs e)
         {
             string SaveFilePath = "Trialballog" ;
             bllBase.FileWrite(SaveFilePath, "End : " + DateTime.Now.ToLongTimeString() + Environment.NewLine);

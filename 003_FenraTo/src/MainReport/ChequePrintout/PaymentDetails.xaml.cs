@@ -232,7 +232,7 @@ namespace FenraTo.MainReport.ChequePrintout
                             querry = " and Cashrpmain.Cheque>='" + obj.NCHEQUEFROM + "' and Cashrpmain.Cheque<='" + obj.NCHEQUETO + "' ";
                         else
                             querry = " and (Cashrpmain.cAcceptedmode='RTGS' or Cashrpmain.cAcceptedmode='NEFT') ";
-                        mClient.getChequeDetailsCompleted += new EventHandler<getChequeDetailsCompletedEventArgs>(mClient_getChequeDetailsCompleted);
+                        mClient.getChequeDetailsCompleted += new EventHandler<FenraTo.MainReportProxy.getChequeDetailsCompletedEventArgs>(mClient_getChequeDetailsCompleted);
                         mClient.getChequeDetailsAsync(obj.DSTARTDATE, obj.DENDDATE, querry, obj.OOWNCODE);
                     }
                 }
@@ -679,11 +679,11 @@ namespace FenraTo.MainReport.ChequePrintout
             }
         }
 
-        void mClient_getChequeDetailsCompleted(object sender, getChequeDetailsCompletedEventArgs e)
+        void mClient_getChequeDetailsCompleted(object sender, FenraTo.MainReportProxy.getChequeDetailsCompletedEventArgs e)
         {
             IsLoading = false;
             List<PaymentDetailsSC> Temp = new List<PaymentDetailsSC>();
-            mClient.getChequeDetailsCompleted -= new EventHandler<getChequeDetailsCompletedEventArgs>(mClient_getChequeDetailsCompleted);
+            mClient.getChequeDetailsCompleted -= new EventHandler<FenraTo.MainReportProxy.getChequeDetailsCompletedEventArgs>(mClient_getChequeDetailsCompleted);
             if (DeCompressor.ErrorHandle(e.Error, "Error", grConSelection) && DeCompressor.Execute(e.Result, out Temp))
             {
                 leChequeDetails.ItemsSource = Temp;
@@ -736,7 +736,7 @@ namespace FenraTo.MainReport.ChequePrintout
                 mClient.ChequeexportCompleted -= new EventHandler<ChequeexportCompletedEventArgs>(mClient_ChequeexportCompleted);
                 mClient.ChequedetailsCompleted -= new EventHandler<ChequedetailsCompletedEventArgs>(mClient_ChequedetailsCompleted);
                 mClient.getCBCodeCompleted -= new EventHandler<getCBCodeCompletedEventArgs>(mClient_getCBCodeCompleted);
-                mClient.getChequeDetailsCompleted -= new EventHandler<getChequeDetailsCompletedEventArgs>(mClient_getChequeDetailsCompleted);
+                mClient.getChequeDetailsCompleted -= new EventHandler<FenraTo.MainReportProxy.getChequeDetailsCompletedEventArgs>(mClient_getChequeDetailsCompleted);
                 mClient.PaymentBatchReInitilizaionCompleted -= new EventHandler<PaymentBatchReInitilizaionCompletedEventArgs>(mClient_PaymentBatchReInitilizaionCompleted);
                 mClient.SetPaymentBatchReInitilizaionCompleted -= new EventHandler<SetPaymentBatchReInitilizaionCompletedEventArgs>(mClient_SetPaymentBatchReInitilizaionCompleted);
                 mClient.PrintCompleted -= new EventHandler<PrintCompletedEventArgs>(mClient_PrintCompleted);

@@ -219,7 +219,7 @@ namespace FenraTo.MainReport.ContractNote
                 // A handler is added on every call to CheckRole. If the same client is reused, a
                 // later call subscribes again, and each completion then runs the handler once per
                 // subscription.
-                _OptionHistory.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(_OptionHistory_GetRolesDetailsCompleted);
+                _OptionHistory.GetRolesDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_OptionHistory_GetRolesDetailsCompleted);
                 // The request runs asynchronously, and its result arrives only through the
                 // completion handler, never as a return value of CheckRole.
                 _OptionHistory.GetRolesDetailsAsync("CONTRACTCANCEL", "", "", null);

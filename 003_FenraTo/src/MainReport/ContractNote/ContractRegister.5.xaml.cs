@@ -31,30 +31,6 @@ namespace FenraTo.MainReport.ContractNote {
     /// </summary>
     public partial class ContractRegister {
 
-        #region Private-Variables ---
-
-        MainReportsServiceClient mClient;
-        MyServiceClient mReport;
-        BaseDXWindow dxWindow;
-
-        private PrintOptionsSC _PrintOptionsSC;
-        private AddonServiceClient _OptionHistory;
-        BillPrintOption ReportContrReg;
-        private List<Model.GetFirmMaster> _Firm;
-        private List<ModNBFCControlSheetSC> _SebiMTBreakup;
-
-        public List<getSettlementMaster> _listSettlementEntity = null;
-        public List<getSettlementMaster> _listPurSettlementEntity = null;
-        public List<getSettlementMaster> _listDemSettlementEntity = null;
-        GridControl brgrid = null;
-        EvraNex brtable = null;
-
-        string OptionTyp = string.Empty;
-        int PurDtOTransT = 0;
-
-        bool SortingFlag = new bool();
-        Uploader objUploader;
-        #endregion
 
 
         #region --  SEBI MT Breakup

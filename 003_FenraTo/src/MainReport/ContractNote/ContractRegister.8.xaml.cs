@@ -283,9 +283,9 @@ namespace FenraTo.MainReport.ContractNote
                     chkExpJV.IsChecked = false;
             }
         }
-        private void _OptionHistory_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        private void _OptionHistory_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            _OptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(_OptionHistory_GetRolesDetailsCompleted);
+            _OptionHistory.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_OptionHistory_GetRolesDetailsCompleted);
 
             if (e.Error != null)
                 MessageHelper.Show(e.Error);

@@ -18,7 +18,6 @@ using System.Reflection;
 using FenraTo.ReportDataProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.MainReports;
-using AppControls = AppControls;
 using DevExpress.XtraPrinting;
 using DevExpress.Printing.ExportHelpers;
 using System.Diagnostics;
@@ -34,7 +33,7 @@ namespace FenraTo.MainReport.PLStatement
     /// <summary>
     /// Interaction logic for PLPeriodicalBalance.xaml
     /// </summary>
-    public partial class PLPeriodicalBalance : AppControls.BaseControl, System.Windows.Markup.IComponentConnector
+    public partial class PLPeriodicalBalance : AppControls.BaseControl
     {
         #region "Private Function"
 

@@ -16,13 +16,11 @@ namespace FenraTo.MainReport.StatutoryReports
     using FenraTo.QueryDataProxy;
     using FenraTo.ReportDataProxy;
     using FenraTo.ReportProgressDuplexProxy;
+    using tblld = Model.tblld;
     public partial class STTAnnexurePrintOut : BaseControl, IBaseControl
     {
         private List<Booktype> _BookType;
         private List<getExchangemaster> loExchange;
-        private CheckEdit chkEntireBranch;
-        private CheckEdit chkentirezone;
-        private CheckEdit chkentireRegion;
         private bool CheckPDFStaus;
         private ErrorWindow.Result lcMsgType;
         #region "Constructor BrokerageD2664"

@@ -137,7 +137,7 @@ namespace FenraTo.MainReport.TransactionBook {
                 }
                 else if (OptionType == "brShareRegis1443")  // NBFC Transfer Register  1443
                 {
-                    mClient.getDosNBFCRegisterCompleted += new EventHandler<getDosNBFCRegisterCompletedEventArgs>(mClient_getDosNBFCRegisterCompleted);
+                    mClient.getDosNBFCRegisterCompleted += new EventHandler<FenraTo.MainReportProxy.getDosNBFCRegisterCompletedEventArgs>(mClient_getDosNBFCRegisterCompleted);
                     mClient.getDosNBFCRegisterAsync(dtTransaction.DateTime, strusethisallnow, PrepareExchangeOption("tblPoatoNbfcben"), dtStart.DateTime, dtEnd.DateTime, _PrintOptionsSC.OutputIndex, lnCopies, _PrintOptionsSC.cFileName, OptionType);
                 }
                 else if (OptionType == "brShareRegis1488")  //Notional Shares Register  1488
@@ -147,7 +147,7 @@ namespace FenraTo.MainReport.TransactionBook {
                 }
                 else if (OptionType == "brShareRegis1441") //Demat Shares Register  1441
                 {
-                    mClient.getDosDematregisterCompleted += new EventHandler<getDosDematregisterCompletedEventArgs>(mClient_getDosDematregisterCompleted);
+                    mClient.getDosDematregisterCompleted += new EventHandler<FenraTo.MainReportProxy.getDosDematregisterCompletedEventArgs>(mClient_getDosDematregisterCompleted);
                     // OptionType and incomplitechk travel as one string joined by "~".
                     mClient.getDosDematregisterAsync(PrepareExchangeOption("Demat"), cboTransType.Text, dtTransaction.DateTime, dtStart.DateTime, dtEnd.DateTime, _PrintOptionsSC.OutputIndex, lnCopies, _PrintOptionsSC.cFileName, OptionType + "~" + incomplitechk, string.Empty, string.Empty, false);
                 }
@@ -399,7 +399,7 @@ namespace FenraTo.MainReport.TransactionBook {
             } catch (Exception ex) {
                 // Clears the loading state so the screen does not stay busy after a failure.
                 IsLoading = false;
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
 
 
@@ -434,7 +434,7 @@ namespace FenraTo.MainReport.TransactionBook {
                 }
             } catch (Exception ex) {
                 IsLoading = false;
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
     }

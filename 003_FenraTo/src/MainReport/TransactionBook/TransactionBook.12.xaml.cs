@@ -20,21 +20,8 @@ namespace FenraTo.MainReport.TransactionBook
     /// </summary>
     public partial class TransactionBook : BaseControl, IBaseControl
     {
-        MainReportsServiceClient mClient;
-        DownloadEngine DownloadEngine = null;
-        SaveFileDialog fileDialog = null;
 
-        TextEditSettings txtDouble ;
-        TextEditSettings txtSale1;
-        private List<ModAutoholdsettlSC> _AutoHold;
-        private List<ModAutoIntSettl> _AutoIntSett;
-        private List<ModBreakupSC> _BreakIntSett;
-        private List<ModSubCharStatus> _SubscribCharg;
-        List<ListContainer> mContainer = null;
 
-        string OptionType;
-        string FileName;
-        bool lOptionEnable;
 
         void mClient_getBouncedRecordsPDFCompleted(object sender, getBouncedRecordsPDFCompletedEventArgs e)
         {

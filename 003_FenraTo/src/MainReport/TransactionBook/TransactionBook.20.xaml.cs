@@ -42,7 +42,7 @@ namespace FenraTo.MainReport.TransactionBook
     /// </summary>
     public partial class TransactionBook : BaseControl, IBaseControl
     {
-        private void mWindowRep_getDosNBFCRegisterCompleted(object sender, getDosNBFCRegisterCompletedEventArgs e)
+        private void mWindowRep_getDosNBFCRegisterCompleted(object sender, FenraTo.ReportDataProxy.getDosNBFCRegisterCompletedEventArgs e)
         {
             try
             {
@@ -76,7 +76,7 @@ namespace FenraTo.MainReport.TransactionBook
             }
         }
 
-        private void mWindowRep_getDosDematregisterCompleted(object sender, getDosDematregisterCompletedEventArgs e)
+        private void mWindowRep_getDosDematregisterCompleted(object sender, FenraTo.ReportDataProxy.getDosDematregisterCompletedEventArgs e)
         {
             try
             {
@@ -504,7 +504,7 @@ namespace FenraTo.MainReport.TransactionBook
             }
         }
 
-        private void objService_GetExchangeDetailsCompleted(object sender, GetExchangeDetailsCompletedEventArgs e)
+        private void objService_GetExchangeDetailsCompleted(object sender, FenraTo.QueryDataProxy.GetExchangeDetailsCompletedEventArgs e)
         {
             objService.GetExchangeDetailsCompleted -= objService_GetExchangeDetailsCompleted;
             IsLoading = false;

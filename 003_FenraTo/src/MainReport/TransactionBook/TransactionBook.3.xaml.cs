@@ -124,7 +124,7 @@ namespace FenraTo.MainReport.TransactionBook
                         // dtTransaction is set above. The handler is attached before the async
                         // call so the completion is not missed.
                         DateTime ldFromDt = DateTime.ParseExact(Helper.year4Dig(dtTransaction.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
-                        objService.GetExchangeDetailsCompleted += new EventHandler<GetExchangeDetailsCompletedEventArgs>(objService_GetExchangeDetailsCompleted);
+                        objService.GetExchangeDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.GetExchangeDetailsCompletedEventArgs>(objService_GetExchangeDetailsCompleted);
                         objService.GetExchangeDetailsAsync(ldFromDt, OptionType, null);
                     }
                     else

@@ -113,10 +113,10 @@ namespace FenraTo.MainReport.TransactionBook
         /// </summary>
         /// <param name="sender">The source of the event.</param>
         /// <param name="e">The <see cref="FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs"/> instance containing the event data.</param>
-        private void objQuanevo_getSettlementDetailsCompleted(object sender, getSettlementDetailsCompletedEventArgs e)
+        private void objQuanevo_getSettlementDetailsCompleted(object sender, FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs e)
         {
             this.IsLoading = false;
-            this.objService.getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+            this.objService.getSettlementDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
             try
             {
                 // Unlike the product handler, && here skips unpacking when the call failed.
@@ -185,7 +185,7 @@ namespace FenraTo.MainReport.TransactionBook
             }
             // The handler is added on each call and removed again when it completes, so each check
             // is handled exactly once.
-            this._AddonProxy.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(this._AddonProxy_GetRolesDetailsCompleted);
+            this._AddonProxy.GetRolesDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(this._AddonProxy_GetRolesDetailsCompleted);
             // The role name depends on OptionType, and any option not listed sends an empty name.
             // These names match the STr4 values in ShortCutBind.
             this._AddonProxy.GetRolesDetailsAsync(OptionType == "brFirmIncorp2652" ? "STATEGST" : OptionType == "brFirmIncorp2651" ? "STATEMASTER" : OptionType == "brAddonUtili1304" ? "MARKPOATRANSFER" : OptionType == "brAddonUtili1415" ? "REINITIALIATIONDEMATID" : OptionType == "brSEBIInspec2621" ? "IMPSEBIEXCEPTCLIENTS" : OptionType == "brSEBIInspec2620" ? "EXCHANGECOLLATERAL" : "", string.Empty, string.Empty, null);
@@ -196,9 +196,9 @@ namespace FenraTo.MainReport.TransactionBook
         /// </summary>
         /// <param name="sender">The source of the event.</param>
         /// <param name="e">The <see cref="GetRolesDetailsCompletedEventArgs" /> instance containing the event data.</param>
-        private void _AddonProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        private void _AddonProxy_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            this._AddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(this._AddonProxy_GetRolesDetailsCompleted);
+            this._AddonProxy.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(this._AddonProxy_GetRolesDetailsCompleted);
             if (e.Error != null)
                 AppControls.MessageHelper.Show(e.Error);
             else if (e.Result != null && e.Result.Count > 0)
@@ -478,7 +478,7 @@ namespace FenraTo.MainReport.TransactionBook
                     SaveFileDialog loSaveFileDialog = new SaveFileDialog();
                     loSaveFileDialog.DefaultExt = "*.Zip";
                     loSaveFileDialog.Filter = "All files (*.Zip)|*.Zip";
-                    string ldate = AldeRia.bll.bllBase.getFileName();
+                    string ldate = FenraTo.bllBase.getFileName();
                     loSaveFileDialog.FileName = "OTP_" + ldate + ".zip";
 
                     if (loSaveFileDialog.ShowDialog() == true)

@@ -27,28 +27,8 @@ namespace FenraTo.MainReport.TransactionBook
     public partial class TransactionBook : BaseControl
     {
         #region Local Variable
-        /// <summary>
-        /// When true, PrepareExchangeOption uses the combo text as it stands and does not rebuild
-        /// it from the selection.
-        /// </summary>
-        private bool FormatComboFlag = false;
-        private MainReportsServiceClient mClient;
-        private DateTime tdTranDt;
         #endregion
 
-        public List<getSettlementMaster> _listSettlementEntity = new List<getSettlementMaster>();
-        private getSettlementMaster selectstring = new getSettlementMaster();
-        private string OptionType = string.Empty;
-        private string TraTyp = string.Empty;
-        /// <summary>
-        /// This is cleared at the start of each PrepareExchangeOption call and holds the last
-        /// filter it built.
-        /// </summary>
-        private string strInnerQuery = string.Empty;
-        /// <summary>
-        /// This receives both exchange out values from Helper.ExchBookSettle.
-        /// </summary>
-        private string exch = string.Empty;
 
         private void FormatComboString()
         {
