@@ -26,7 +26,7 @@ namespace FenraTo.MainReport
     /// <summary>
     /// Interaction logic for BankRecoSummary.xaml
     /// </summary>
-    public partial class BankRecoSummary : BaseControl, IStyleConnector
+    public partial class BankRecoSummary : BaseControl
     {
 
         /// <summary>

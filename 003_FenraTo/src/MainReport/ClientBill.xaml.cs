@@ -36,6 +36,7 @@ using DevExpress.XtraPrinting.Drawing;
 using System.ComponentModel;
 using System.Reflection;
 using DevExpress.XtraPrinting.BarCode;
+using FenraTo.QuanevoData.ClientwiseDetails.Transactions;
 
 namespace FenraTo.MainReport
 {

@@ -26,8 +26,6 @@ namespace FenraTo.MainReport
     {
         #region Private Variable Defenition
 
-        private modDigitallySignedReportsparam param { get; set; }
-        private List<Reportdetails> listreport { get; set; }
         object dailymultidata = new object();
 
 

@@ -28,7 +28,6 @@ namespace FenraTo.MainReport
         #region Object Declarations
         List<getactivedpcode> lstdpcodelst;        
         IList<ServiceIpoDealerdef> oDealerlist = new List<ServiceIpoDealerdef>();
-        ExchangeMasterClient _exchMasterclient;
         DevExpress.Xpf.Printing.PrintableControlLink link;
         DevExpress.XtraPrinting.CompositeLink compositeLink;
         byte[] lczipfile;

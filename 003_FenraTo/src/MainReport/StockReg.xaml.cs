@@ -496,17 +496,17 @@ namespace FenraTo.MainReport
             }
         }
 
-        private void leBranchCode_PopupClosed(object sender, ClosePopupEventArgs e)
+        private void leBranchCode_PopupClosed(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
         {
             _BranchName = Helper.BranchCode(leBranchCode);
 
         }
-        private void leScripCode_PopupClosed(object sender, ClosePopupEventArgs e)
+        private void leScripCode_PopupClosed(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
         {
             _ScripName = Helper.getClientListDetails(leScripCode);
         }
 
-        private void leDPCodeDPID_PopupClosed(object sender, ClosePopupEventArgs e)
+        private void leDPCodeDPID_PopupClosed(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
         {
             _DpCode = Helper.DPCodeDPIP(leDPCodeDPID, out _DPID);
         }

@@ -36,30 +36,8 @@ namespace FenraTo.MainReports
     /// <summary>
     /// Interaction logic for ClientBillZoom.xaml
     /// </summary>
-    public class ClientBillZoom : BaseControl, IBaseControl, IComponentConnector
+    public partial class ClientBillZoom : BaseControl, IBaseControl
     {
-        internal DevExpress.Xpf.LayoutControl.LayoutControl lyoutCtrl;
-        internal DevExpress.Xpf.LayoutControl.LayoutGroup lyOutGrpDateCriteria;
-        internal DevExpress.Xpf.LayoutControl.LayoutGroup lytGrpSelection;
-        internal DevExpress.Xpf.LayoutControl.LayoutItem lyiTemExch;
-        internal DevExpress.Xpf.Editors.TextEdit txtExch;
-        internal DevExpress.Xpf.LayoutControl.LayoutItem lyiTemBkTyp;
-        internal DevExpress.Xpf.Editors.TextEdit txtBkTyp;
-        internal DevExpress.Xpf.LayoutControl.LayoutItem lyiTemSettle;
-        internal DevExpress.Xpf.Editors.TextEdit txtSettlement;
-        internal DevExpress.Xpf.Editors.TextEdit dtpStartDate;
-        internal DevExpress.Xpf.Editors.TextEdit dtpToDate;
-        internal AppControls.ActionControl btnBasic;
-        internal DevExpress.Xpf.LayoutControl.LayoutGroup AccountDetails;
-        internal DevExpress.Xpf.LayoutControl.LayoutItem lyItemAccountCode;
-        internal AppControls.MyCrocine ctxtAccountCode;
-        internal DevExpress.Xpf.LayoutControl.LayoutItem lyItemAccountName;
-        internal AppControls.MyCrocine ctxtAccountName;
-        internal DevExpress.Xpf.LayoutControl.LayoutItem lyIBillNo;
-        internal AppControls.MyCrocine ctxtBillNumber;
-        internal AppControls.MyCrocine txtNet;
-        internal DevExpress.Xpf.Grid.GridControl grClBillZoom;
-        internal AppControls.EvraNex grClientBillZoomView;
 
         public string cClientBillZoom = string.Empty;
         bool _CtrlPressed = false;
@@ -379,108 +357,6 @@ namespace FenraTo.MainReports
             this.Resources["FinancialZoomNetConverter"] = null;
             this.Resources["FinancialZoomDebitConverter"] = null;
 
-        }
-
-        private bool _contentLoaded;
-
-        /// <summary>
-        /// InitializeComponent
-        /// </summary>
-        [System.Diagnostics.DebuggerNonUserCodeAttribute()]
-        [System.CodeDom.Compiler.GeneratedCodeAttribute("PresentationBuildTasks", "4.0.0.0")]
-        public void InitializeComponent()
-        {
-            if (_contentLoaded)
-            {
-                return;
-            }
-            _contentLoaded = true;
-            System.Uri resourceLocater = new System.Uri("/SolvoRa;component/mainreport/clientbillzoom.xaml", System.UriKind.Relative);
-
-            System.Windows.Application.LoadComponent(this, resourceLocater);
-        }
-
-        /// <summary>
-        /// Connect
-        /// </summary>
-        [System.Diagnostics.DebuggerNonUserCodeAttribute()]
-        [System.CodeDom.Compiler.GeneratedCodeAttribute("PresentationBuildTasks", "4.0.0.0")]
-        [System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Never)]
-        void System.Windows.Markup.IComponentConnector.Connect(int connectionId, object target)
-        {
-            switch (connectionId)
-            {
-                case 1:
-                    this.lyoutCtrl = ((DevExpress.Xpf.LayoutControl.LayoutControl)(target));
-                    return;
-                case 2:
-                    this.lyOutGrpDateCriteria = ((DevExpress.Xpf.LayoutControl.LayoutGroup)(target));
-                    return;
-                case 3:
-                    this.lytGrpSelection = ((DevExpress.Xpf.LayoutControl.LayoutGroup)(target));
-                    return;
-                case 4:
-                    this.lyiTemExch = ((DevExpress.Xpf.LayoutControl.LayoutItem)(target));
-                    return;
-                case 5:
-                    this.txtExch = ((DevExpress.Xpf.Editors.TextEdit)(target));
-                    return;
-                case 6:
-                    this.lyiTemBkTyp = ((DevExpress.Xpf.LayoutControl.LayoutItem)(target));
-                    return;
-                case 7:
-                    this.txtBkTyp = ((DevExpress.Xpf.Editors.TextEdit)(target));
-                    return;
-                case 8:
-                    this.lyiTemSettle = ((DevExpress.Xpf.LayoutControl.LayoutItem)(target));
-                    return;
-                case 9:
-                    this.txtSettlement = ((DevExpress.Xpf.Editors.TextEdit)(target));
-                    return;
-                case 10:
-                    this.dtpStartDate = ((DevExpress.Xpf.Editors.TextEdit)(target));
-                    return;
-                case 11:
-                    this.dtpToDate = ((DevExpress.Xpf.Editors.TextEdit)(target));
-                    return;
-                case 12:
-                    this.btnBasic = ((AppControls.ActionControl)(target));
-                    return;
-                case 13:
-                    this.AccountDetails = ((DevExpress.Xpf.LayoutControl.LayoutGroup)(target));
-                    return;
-                case 14:
-                    this.lyItemAccountCode = ((DevExpress.Xpf.LayoutControl.LayoutItem)(target));
-                    return;
-                case 15:
-                    this.ctxtAccountCode = ((AppControls.MyCrocine)(target));
-                    return;
-                case 16:
-                    this.lyItemAccountName = ((DevExpress.Xpf.LayoutControl.LayoutItem)(target));
-                    return;
-                case 17:
-                    this.ctxtAccountName = ((AppControls.MyCrocine)(target));
-                    return;
-                case 18:
-                    this.lyIBillNo = ((DevExpress.Xpf.LayoutControl.LayoutItem)(target));
-                    return;
-                case 19:
-                    this.ctxtBillNumber = ((AppControls.MyCrocine)(target));
-                    return;
-                case 20:
-                    this.txtNet = ((AppControls.MyCrocine)(target));
-                    return;
-                case 21:
-                    this.grClBillZoom = ((DevExpress.Xpf.Grid.GridControl)(target));
-                    return;
-                case 22:
-                    this.grClientBillZoomView = ((AppControls.EvraNex)(target));
-                    this.grClientBillZoomView.RowDoubleClick += new DevExpress.Xpf.Grid.RowDoubleClickEventHandler(this.grClientBillZoomView_RowDoubleClick);
-                    this.grClientBillZoomView.KeyDown += new System.Windows.Input.KeyEventHandler(this.grClientBillZoomView_KeyDown);
-                    this.grClientBillZoomView.KeyUp += new System.Windows.Input.KeyEventHandler(this.grClientBillZoomView_KeyUp);
-                    return;
-            }
-            this._contentLoaded = true;
         }
     }
 

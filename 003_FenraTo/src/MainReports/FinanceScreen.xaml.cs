@@ -83,6 +83,7 @@ namespace FenraTo.MainReports
         bool lSearchDone = false;
         bool isZoomWind = false;
         FinancePrint objFinPrint = null;
+        LDSearchWindow frmSearch = null;
         bool lOkClicked = false;
         string tcClientCode = string.Empty;
         bool tlStockexchange = false;

@@ -563,7 +563,7 @@ namespace FenraTo.MainReport.PLStatement
         #region Dataselection
 
 
-        void cbcZone_PopupClosed(object sender, ClosePopupEventArgs e)
+        void cbcZone_PopupClosed(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
         {
             try
             {
@@ -587,7 +587,7 @@ namespace FenraTo.MainReport.PLStatement
 
         }
 
-        void leRegion_PopupClosed(object sender, ClosePopupEventArgs e)
+        void leRegion_PopupClosed(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
         {
             // Branch filtering runs only when branches have been loaded.
             if (_Branchcode != null && _Branchcode.Count > 0)

@@ -15,6 +15,7 @@ using DevExpress.Xpf.DXBinding;
 using DevExpress.Xpf.PdfViewer;
 using FenraTo.CustomControl;
 using FenraTo.QuanevoData.ClientwiseDetails;
+using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss;
 
 namespace FenraTo.MainReport.TransactionBook
 {

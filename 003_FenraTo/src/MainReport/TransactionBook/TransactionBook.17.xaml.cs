@@ -12,6 +12,7 @@ using AppControls;
 using FenraTo.Master.FirmIncorporation;
 using FenraTo.MISReports;
 using System.Data;
+using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss;
 
 namespace FenraTo.MainReport.TransactionBook
 {

@@ -32,7 +32,7 @@ using DevExpress.Xpf.DocumentViewer;
 
 namespace FenraTo.MainReport.TransactionBook
 {
-    public partial class TransactionBook : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+    public partial class TransactionBook : BaseControl, IBaseControl
     {
         string lcXmlFileName = string.Empty;
         List<getotpnonconfirmationsqoff> _listotpnonconfirmationsqoff = null;
