@@ -10,23 +10,15 @@ namespace FenraTo.MainReport.TransactionBook {
     using System.Windows.Interop;
     using AppControls;
     using System.Windows.Threading;
-    using PrintReceipts;
-    using FenraTo.MyReportProxy;
     using FenraTo.MainReportProxy;
     using System.Windows.Controls.Primitives;
-    using FenraTo.JalbeVel;
-    using FenraTo.MyClientProxy;
     using DevExpress.Xpf.Controls;
     using Model;
     using DevExpress.Xpf.PdfViewer;
-    using LD.Model.MyParsers;
     using DevExpress.XtraPrinting;
     using System.Windows.Media.Animation;
     using DevExpress.Xpf.Charts;
     using DevExpress.XtraReports.UI;
-    using FenraTo.MyFinanceProxy;
-    using FenraTo.Web.Reports;
-    using FenraTo.MainReport.ReportProxys;
 
     public partial class TransactionBook : BaseControl {
         /// <summary>
@@ -145,7 +137,7 @@ namespace FenraTo.MainReport.TransactionBook {
                 }
                 else if (OptionType == "brShareRegis1443")  // NBFC Transfer Register  1443
                 {
-                    mClient.getDosNBFCRegisterCompleted += new EventHandler<getDosNBFCRegisterCompletedEventArgs>(mClient_getDosNBFCRegisterCompleted);
+                    mClient.getDosNBFCRegisterCompleted += new EventHandler<FenraTo.MainReportProxy.getDosNBFCRegisterCompletedEventArgs>(mClient_getDosNBFCRegisterCompleted);
                     mClient.getDosNBFCRegisterAsync(dtTransaction.DateTime, strusethisallnow, PrepareExchangeOption("tblPoatoNbfcben"), dtStart.DateTime, dtEnd.DateTime, _PrintOptionsSC.OutputIndex, lnCopies, _PrintOptionsSC.cFileName, OptionType);
                 }
                 else if (OptionType == "brShareRegis1488")  //Notional Shares Register  1488
@@ -155,7 +147,7 @@ namespace FenraTo.MainReport.TransactionBook {
                 }
                 else if (OptionType == "brShareRegis1441") //Demat Shares Register  1441
                 {
-                    mClient.getDosDematregisterCompleted += new EventHandler<getDosDematregisterCompletedEventArgs>(mClient_getDosDematregisterCompleted);
+                    mClient.getDosDematregisterCompleted += new EventHandler<FenraTo.MainReportProxy.getDosDematregisterCompletedEventArgs>(mClient_getDosDematregisterCompleted);
                     // OptionType and incomplitechk travel as one string joined by "~".
                     mClient.getDosDematregisterAsync(PrepareExchangeOption("Demat"), cboTransType.Text, dtTransaction.DateTime, dtStart.DateTime, dtEnd.DateTime, _PrintOptionsSC.OutputIndex, lnCopies, _PrintOptionsSC.cFileName, OptionType + "~" + incomplitechk, string.Empty, string.Empty, false);
                 }
@@ -407,7 +399,7 @@ namespace FenraTo.MainReport.TransactionBook {
             } catch (Exception ex) {
                 // Clears the loading state so the screen does not stay busy after a failure.
                 IsLoading = false;
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
 
 
@@ -442,7 +434,7 @@ namespace FenraTo.MainReport.TransactionBook {
                 }
             } catch (Exception ex) {
                 IsLoading = false;
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
         }
     }
