@@ -34,7 +34,6 @@ using FenraTo.ReportDataProxy;
 using FenraTo.MISReports;
 
 
-using MessageBoxResult = DevExpress.Xpf.Core.MessageBoxResult;
 
 using Model;
 using FenraTo.LDErrorWriter;

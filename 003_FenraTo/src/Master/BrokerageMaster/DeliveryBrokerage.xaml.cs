@@ -896,7 +896,7 @@ namespace FenraTo.Master.BrokerageMaster
             lnnoofcopies = this._PrintOptionsSC.OutputIndex == 0 || this._PrintOptionsSC.OutputIndex == 1 ? Convert.ToInt32(this._PrintOptionsSC.NoofCopies) : 1;
             lcSubString = usrReportDeliveryBrokerage.rdAlpha.IsChecked == true ? "Alphabetical" : "CodeWise";
             mDos = ServiceFactory.CreateMyReportsClient();
-            mDos.GetDosDeliveryBrokerageCompleted += new EventHandler<GetDosDeliveryBrokerageCompletedEventArgs>(mDos_GetDosDeliveryBrokerageCompleted);
+            mDos.GetDosDeliveryBrokerageCompleted += new EventHandler<FenraTo.ReportDataProxy.GetDosDeliveryBrokerageCompletedEventArgs>(mDos_GetDosDeliveryBrokerageCompleted);
             mDos.GetDosDeliveryBrokerageAsync(lcFilterCriteria, this._PrintOptionsSC.cFileName, lnnoofcopies, this._PrintOptionsSC.OutputIndex, lcSubString, "", lcOptionType, this._PrintOptionsSC.PrintOption);
             }
         #endregion Report
@@ -1838,10 +1838,10 @@ namespace FenraTo.Master.BrokerageMaster
         /// Window Preview unpacks the returned XML and shows it in the report. The other outputs
         /// pass the zipped result on. File uses status 2, Printer uses 1 and Dos Preview uses 4.
         /// </summary>
-        private void mDos_GetDosDeliveryBrokerageCompleted(object sender, GetDosDeliveryBrokerageCompletedEventArgs e)
+        private void mDos_GetDosDeliveryBrokerageCompleted(object sender, FenraTo.ReportDataProxy.GetDosDeliveryBrokerageCompletedEventArgs e)
             {
             IsLoading = false;
-            mDos.GetDosDeliveryBrokerageCompleted -= new EventHandler<GetDosDeliveryBrokerageCompletedEventArgs>(mDos_GetDosDeliveryBrokerageCompleted);
+            mDos.GetDosDeliveryBrokerageCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetDosDeliveryBrokerageCompletedEventArgs>(mDos_GetDosDeliveryBrokerageCompleted);
             if (e.UserState.Equals("Window Preview"))
                 {
                 string lcBrokerageString = string.Empty;
@@ -2171,7 +2171,7 @@ namespace FenraTo.Master.BrokerageMaster
             if (mDos != null)
                 {
                 mDos.Abort();
-                mDos.GetDosDeliveryBrokerageCompleted -= new EventHandler<GetDosDeliveryBrokerageCompletedEventArgs>(mDos_GetDosDeliveryBrokerageCompleted);
+                mDos.GetDosDeliveryBrokerageCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetDosDeliveryBrokerageCompletedEventArgs>(mDos_GetDosDeliveryBrokerageCompleted);
                 mDos = null;
                 }
             if (_AddonProxy != null)

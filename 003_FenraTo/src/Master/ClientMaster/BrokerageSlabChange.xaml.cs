@@ -1,12 +1,8 @@
 using AppControls;
 using FenraTo.AddonProxy;
-using FenraTo.Master.ClientMaster.Reports;
 using FenraTo.MasterProxy;
-using LDMain.MyError;
-using LDMain.SitPegSOA;
 using FenraTo.iTradeProxy;
 using Model;
-using ReportAPI;
 using ServerSerialization;
 using System;
 using System.Collections.Generic;

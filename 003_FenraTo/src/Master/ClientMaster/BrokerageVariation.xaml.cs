@@ -1,7 +1,6 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
-using LDAddon.bll;
 using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;

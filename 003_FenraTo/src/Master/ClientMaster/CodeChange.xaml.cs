@@ -22,8 +22,6 @@ using DevExpress.Xpf.Bars;
 using System.Security.Cryptography;
 using DevExpress.Xpf.Controls;
 using FenraTo.iTradeProxy;
-using LDAddon.bll;
-using SolvoRa.fm;
 
 
 namespace FenraTo.Master.ClientMaster

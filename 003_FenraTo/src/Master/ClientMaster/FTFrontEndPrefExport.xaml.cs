@@ -10,9 +10,6 @@ using DevExpress.Xpf.Grid;
 using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
-using LDMain.Reports.BackOffice;
-using LDMain.Helpers;
-using LDMain.Reports;
 using Model;
 using Microsoft.Win32;
 

@@ -20,7 +20,6 @@ using AppControls;
 using Model;
 using Serialization;
 
-using SolvoRa.Report.Report.Master.ClientMaster.AccountClosureLetter;
 
 using DevExpress.XtraReports.UI;
 
@@ -102,8 +101,8 @@ namespace FenraTo.Master.ClientMaster.AccountClosureLetter
       private List<getClientlisttable> _listClients = null;
       private List<ListContainer> _listContainer = new List<ListContainer>();
       private List<ReportStatus> _ReportStatus = null;
-      private List<tblld> Ecode = null;
-      private List<tblld> Ecode1 = null;
+      private List<Model.tblld> Ecode = null;
+      private List<Model.tblld> Ecode1 = null;
       private getClientlisttable loRange = null;
 
       DevExpress.XtraRichEdit.RichEditDocumentServer result1 = null;
@@ -691,30 +690,30 @@ namespace FenraTo.Master.ClientMaster.AccountClosureLetter
       }
       private void FillCombo()
       {
-          Ecode = new List<tblld>();
+          Ecode = new List<Model.tblld>();
           if (OptionName == "brClientMast1451")
           {
-              Ecode.Add(new tblld() { Str1 = "Printer" });
-              Ecode.Add(new tblld() { Str1 = "File" });
-              Ecode.Add(new tblld() { Str1 = "Dos Preview" });
-              Ecode.Add(new tblld() { Str1 = "Window Preview" });
+              Ecode.Add(new Model.tblld() { Str1 = "Printer" });
+              Ecode.Add(new Model.tblld() { Str1 = "File" });
+              Ecode.Add(new Model.tblld() { Str1 = "Dos Preview" });
+              Ecode.Add(new Model.tblld() { Str1 = "Window Preview" });
           }
           else if (OptionName == "brClientMast2415")
           {
-              Ecode.Add(new tblld() { Str1 = "Send mail" });
-              Ecode.Add(new tblld() { Str1 = "Send PDF" });
+              Ecode.Add(new Model.tblld() { Str1 = "Send mail" });
+              Ecode.Add(new Model.tblld() { Str1 = "Send PDF" });
           }
           else
           {
-              Ecode.Add(new tblld() { Str1 = "Printer" });
-              Ecode.Add(new tblld() { Str1 = "File" });
-              Ecode.Add(new tblld() { Str1 = "Dos Preview" });
-              Ecode.Add(new tblld() { Str1 = "Window Preview" });
-              Ecode.Add(new tblld() { Str1 = "Mail Merge" });
-              Ecode.Add(new tblld() { Str1 = "PDF" });
-              Ecode.Add(new tblld() { Str1 = "Entire PDF" });
+              Ecode.Add(new Model.tblld() { Str1 = "Printer" });
+              Ecode.Add(new Model.tblld() { Str1 = "File" });
+              Ecode.Add(new Model.tblld() { Str1 = "Dos Preview" });
+              Ecode.Add(new Model.tblld() { Str1 = "Window Preview" });
+              Ecode.Add(new Model.tblld() { Str1 = "Mail Merge" });
+              Ecode.Add(new Model.tblld() { Str1 = "PDF" });
+              Ecode.Add(new Model.tblld() { Str1 = "Entire PDF" });
               if (OptionName == "brAccountClo1900")
-                  Ecode.Add(new tblld() { Str1 = "Send Mail" });
+                  Ecode.Add(new Model.tblld() { Str1 = "Send Mail" });
           }
           ccboOutput.ValueMember = "Str1";
           ccboOutput.DisplayMember = "Str1";
@@ -749,19 +748,19 @@ namespace FenraTo.Master.ClientMaster.AccountClosureLetter
       }
       private void FillSelection()
       {
-          Ecode = new List<tblld>();
-          Ecode.Add(new tblld() { Str1 = "Lower Case Alpha Characters" });
-          Ecode.Add(new tblld() { Str1 = "Upper Case Alpha Characters" });
-          Ecode.Add(new tblld() { Str1 = "Numeric Characters" });
-          Ecode.Add(new tblld() { Str1 = "Special Characters" });
+          Ecode = new List<Model.tblld>();
+          Ecode.Add(new Model.tblld() { Str1 = "Lower Case Alpha Characters" });
+          Ecode.Add(new Model.tblld() { Str1 = "Upper Case Alpha Characters" });
+          Ecode.Add(new Model.tblld() { Str1 = "Numeric Characters" });
+          Ecode.Add(new Model.tblld() { Str1 = "Special Characters" });
           cboSelectionCriteria.ValueMember = "Str1";
           cboSelectionCriteria.DisplayMember = "Str1";
           cboSelectionCriteria.SelectedIndex = 0;
           cboSelectionCriteria.ItemsSource = Ecode;
-          Ecode1 = new List<tblld>();
-          Ecode1.Add(new tblld() { Str1 = "Terminal Code" });
-          Ecode1.Add(new tblld() { Str1 = "BackOffice Code" });
-          Ecode1.Add(new tblld() { Str1 = "PAN" });
+          Ecode1 = new List<Model.tblld>();
+          Ecode1.Add(new Model.tblld() { Str1 = "Terminal Code" });
+          Ecode1.Add(new Model.tblld() { Str1 = "BackOffice Code" });
+          Ecode1.Add(new Model.tblld() { Str1 = "PAN" });
           ccboCliCode.ValueMember = "Str1";
           ccboCliCode.DisplayMember = "Str1";
           ccboCliCode.SelectedIndex = 0;

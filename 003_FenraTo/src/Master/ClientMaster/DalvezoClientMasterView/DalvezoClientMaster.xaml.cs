@@ -1,6 +1,5 @@
 namespace FenraTo.Master.ClientMaster.DalvezoClientMasterView
 {
-    using LDAddon.bll;
     using AppControls;
     using System;
     using System.Collections.Generic;

@@ -8,8 +8,6 @@ using System.Windows.Documents;
 using System.Windows.Ink;
 using System.Windows.Media.Animation;
 using AppControls;
-using LDMain.StaticData;
-using LDAddon.bll;
 using Model;
 using DevExpress.Xpf.Grid;
 using FenraTo.DayToDayProxy;

@@ -4,7 +4,6 @@ using System.Windows.Controls;
 using System.IO;
 using AppControls;
 using TalteTra;
-using AldeRia.bll;
 using FenraTo.MasterProxy;
 using Model;
 

@@ -1,11 +1,9 @@
 using Model;
-using LDAddon.bll;
 using DevExpress.Xpf.Grid;
 using System.Windows;
 using System.Windows.Controls;
 
 using AppControls;
-using LDMain.StaticData;
 using FenraTo.DayToDayProxy;
 using DevExpress.Xpf.Editors;
 

@@ -1,8 +1,6 @@
 using Model;
 using System.Windows;
 using System.Windows.Controls;
-using LDAddon.bll;
-using LDMain.StaticData;
 using FenraTo.DayToDayProxy;
 using AppControls;
 using MasterProxy = FenraTo.MasterProxy;

@@ -20,8 +20,7 @@ using FenraTo.AddonProxy;
 using System.ComponentModel;
 using System.Diagnostics;
 using TalteTra;
-using LD.Model;
-using LD.Model.Report;
+using Model;
 
 
 namespace FenraTo.Master.ClientMaster.SplitDetailsModification
@@ -565,7 +564,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             try
             {
                 mClient = ServiceFactory.CreateMasterClient();
-                mClient.getMasterDetailsCompleted += new EventHandler<getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
+                mClient.getMasterDetailsCompleted += new EventHandler<FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
                 mClient.getMasterDetailsAsync(32, "");
 
                 mClient.getstatecitylookupCompleted += new EventHandler<getstatecitylookupCompletedEventArgs>(mClient_getstatecitylookupCompleted1);
@@ -1230,7 +1229,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         /// The service result is not read; the UCC list comes from the static collection, and the
         /// first entry is preselected.
         /// </summary>
-        void mClient_getMasterDetailsCompleted(object sender, getMasterDetailsCompletedEventArgs e)
+        void mClient_getMasterDetailsCompleted(object sender, FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs e)
         {
             cbcUccService.ItemsSource = _static.UCCService;
             cbcUccService.DisplayMember = "DisplayMember";

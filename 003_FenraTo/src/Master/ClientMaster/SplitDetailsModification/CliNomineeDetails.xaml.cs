@@ -15,7 +15,6 @@ using System.Windows.Media.Effects;
 using FenraTo.CustomControl;
 using DevExpress.Xpf.Editors;
 using System.Linq;
-using LDMain.OutputServiceProxy;
 using System.ComponentModel;
 using FenraTo.AddonProxy;
 using Microsoft.VisualBasic;
@@ -466,7 +465,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         public void FillDetails()
         {
             _MasterProxy = ServiceFactory.CreateMasterClient();
-            _MasterProxy.getMasterDetailsCompleted += new EventHandler<getMasterDetailsCompletedEventArgs>(_MasterProxy_getMasterDetailsCompleted);
+            _MasterProxy.getMasterDetailsCompleted += new EventHandler<FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs>(_MasterProxy_getMasterDetailsCompleted);
             _MasterProxy.getMasterDetailsAsync(32, null);
         }
 
@@ -475,7 +474,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         /// are filled. Flag 1 opens the Minor box for editing. Flag 0 locks that nominee's guardian
         /// group.
         /// </summary>
-        void _MasterProxy_getMasterDetailsCompleted(object sender, getMasterDetailsCompletedEventArgs e)
+        void _MasterProxy_getMasterDetailsCompleted(object sender, FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs e)
         {
             List<ListContainer> lst = null;
             if (MinorNomineeContext.Nnmonineeminorflag == 1)

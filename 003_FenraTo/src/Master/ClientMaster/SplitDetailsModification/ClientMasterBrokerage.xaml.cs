@@ -1,5 +1,4 @@
 using AppControls;
-using LD.Helper.DataHelper;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -7,12 +6,8 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 using FenraTo.MISReportProxy;
-using LDMain.TransactionProxy;
 using DevExpress.Xpf.Grid;
 using Model;
-using Converter = FenraTo.Master.Converter;
-using LD.Helper.Common;
-using LDMain.ReportsProxy;
 using LD.Report;
 
 namespace FenraTo.Master.ClientMaster.SplitDetailsModification

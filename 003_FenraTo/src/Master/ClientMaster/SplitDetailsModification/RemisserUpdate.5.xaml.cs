@@ -1,5 +1,4 @@
 using AppControls;
-using Selbetor;
 using DevExpress.Mvvm.Native;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
@@ -12,102 +11,8 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
     /// </summary>
     public partial class RemisserUpdate : AppControls.BaseControl, IBaseControl
     {
-        internal DevExpress.Xpf.LayoutControl.LayoutControl LayoutRoot;
-        internal AppControls.Operations crud;
-        internal TextEdit txtClientcode;
-        internal AppControls.MyButtonEdit navCrudOK;
-        internal TextEdit txtclname;
-        internal TextEdit txtterminal;
-        internal TextEdit txtBranch;
-        internal AppControls.MyTabControl tabControl;
-        internal AppControls.sdkTabItem tbiRemissiser;
-        internal DevExpress.Xpf.LayoutControl.LayoutControl LayoutRootRemissiser;
-        internal TextEdit ctxtcashsegment;
-        internal AppControls.MyButtonEdit btnCashCheck;
-        internal TextEdit ctxtfuturetrades;
-        internal AppControls.MyButtonEdit btnFutCheck;
-        internal TextEdit ctxtoptiontrades;
-        internal AppControls.MyButtonEdit btnOptCheck;
-        internal TextEdit ctxtNifty;
-        internal AppControls.MyButtonEdit btnNiftyCheck;
-        internal TextEdit ctxtBank;
-        internal AppControls.MyButtonEdit btnBankCheck;
-        internal TextEdit ctxtStock;
-        internal AppControls.MyButtonEdit btnStockCheck;
-        internal AppControls.MyDateEdit dtvaliduptodate;
-
         /// <summary>
-        /// Sub-agent slots 1 to 4 use the same set of controls: a code lookup and a name, then
-        /// jobbing, delivery, futures and option rates, each with a type combo, and finally volume
-        /// brokerage.
-        /// </summary>
-        internal AppControls.MyLookUpEdit ctxtsubcode1;
-        internal TextEdit ctxtsubname1;
-        internal TextEdit ctxtjobbingrate1;
-        internal AppControls.MyComboBoxEdit cbcjobbingtype1;
-        internal TextEdit ctxtdelgrate1;
-        internal AppControls.MyComboBoxEdit cbcdeliverytype1;
-        internal TextEdit ctxtfutrate1;
-        internal AppControls.MyComboBoxEdit cbcfuttype1;
-        internal TextEdit ctxtoptionrate1;
-        internal AppControls.MyComboBoxEdit cbcoptiontype1;
-        internal TextEdit ctxtVolbrok1;
-
-        internal AppControls.MyLookUpEdit ctxtsubcode2;
-        internal TextEdit ctxtsubname2;
-        internal TextEdit ctxtjobbingrate2;
-        internal AppControls.MyComboBoxEdit cbcjobbingtype2;
-        internal TextEdit ctxtdelgrate2;
-        internal AppControls.MyComboBoxEdit cbcdeliverytype2;
-        internal TextEdit ctxtfutrate2;
-        internal AppControls.MyComboBoxEdit cbcfuttype2;
-        internal TextEdit ctxtoptionrate2;
-        internal AppControls.MyComboBoxEdit cbcoptiontype2;
-        internal TextEdit ctxtVolbrok2;
-
-        internal AppControls.MyLookUpEdit ctxtsubcode3;
-        internal TextEdit ctxtsubname3;
-        internal TextEdit ctxtjobbingrate3;
-        internal AppControls.MyComboBoxEdit cbcjobbingtype3;
-        internal TextEdit ctxtdelgrate3;
-        internal AppControls.MyComboBoxEdit cbcdeliverytype3;
-        internal TextEdit ctxtfutrate3;
-        internal AppControls.MyComboBoxEdit cbcfuttype3;
-        internal TextEdit ctxtoptionrate3;
-        internal AppControls.MyComboBoxEdit cbcoptiontype3;
-        internal TextEdit ctxtVolbrok3;
-
-        internal AppControls.MyLookUpEdit ctxtsubcode4;
-        internal TextEdit ctxtsubname4;
-        internal TextEdit ctxtjobbingrate4;
-        internal AppControls.MyComboBoxEdit cbcjobbingtype4;
-        internal TextEdit ctxtdelgrate4;
-        internal AppControls.MyComboBoxEdit cbcdeliverytype4;
-        internal TextEdit ctxtfutrate4;
-        internal AppControls.MyComboBoxEdit cbcfuttype4;
-        internal TextEdit ctxtoptionrate4;
-        /// <summary>
-        /// This field is declared as ComboBoxEdit rather than AppControls.MyComboBoxEdit, unlike
-        /// the other three option type combos.
-        /// </summary>
-        internal ComboBoxEdit cbcoptiontype4;
-        internal TextEdit ctxtVolbrok4;
-
-        internal MemoEdit CtxtClientnotes;
-        internal AppControls.sdkTabItem tbiRemissiser1;
-        internal DevExpress.Xpf.LayoutControl.LayoutControl LayoutRootRemissiser1;
-        internal GridControl grdRemiexch;
-        internal TableView grvwRemiExch;
-        internal GridControl grdSubBrok;
-        internal GridColumn colvolbrok1;
-        internal GridColumn colvolbrok2;
-        internal GridColumn colvolbrok3;
-        internal GridColumn colvolbrok4;
-        internal DevExpress.Xpf.Editors.Settings.DateEditSettings lcNewDate1;
-        internal TableView grvwSubbrok;
-
-        /// <summary>
-        /// Call this only after every field below refers to its control, or the first subscription
+        /// Call this only after every field refers to its control, or the first subscription
         /// throws a NullReferenceException. Each call adds every handler again, so calling it twice
         /// makes each event run its handler twice.
         /// </summary>

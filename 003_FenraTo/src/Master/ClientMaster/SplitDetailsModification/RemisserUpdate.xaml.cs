@@ -9,18 +9,11 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
     using DevExpress.Xpf.Grid;
     using DevExpress.Xpf.LayoutControl;
     using TalteTra;
-    using LDAddon;
-    using LDAddon.bll;
     using FenraTo.AddonProxy;
     using FenraTo.ClientMaster.Helper;
-    using FenraTo.ClientMaster.ProLookUp;
-    using LDMain.Helper;
     using FenraTo.LDErrorWriter;
     using FenraTo.MasterProxy;
-    using LDMain.ViewModel;
-    using LDReports.Master.ClientMaster.APCounselor;
     using Model;
-    using Model.MasterSC;
     using System;
     using System.Collections.Generic;
     using System.Diagnostics;
@@ -232,6 +225,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 base.AllowMultipleInstance = false;
 
                 this.InitializeComponent();
+                ConnectLayoutEvents();
                 this.lcOptionType = tcOptionType;
 
                 // The Cash, Futures and Options check buttons start disabled.
@@ -414,6 +408,16 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             // CurrCRUDState is sent with the request. It is "Updated" after Edit and "Cancel"
             // after Cancel, and it starts empty if neither has run.
             this._MasterProxy.GetSubBrokVariationAsync(this.Assign(), Convert.ToString(this.CurrCRUDState));
+        }
+
+        public string GetTitle()
+        {
+            return "Remissier Update";
+        }
+
+        public Control DefaultFocusableControl
+        {
+            get { return null; }
         }
     }
 }

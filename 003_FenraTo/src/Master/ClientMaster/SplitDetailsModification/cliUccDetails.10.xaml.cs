@@ -7,17 +7,15 @@ using DevExpress.Mvvm;
 using DevExpress.Mvvm.UI;
 using DevExpress.Mvvm.DataAnnotations;
 using TalteTra;
-using LD.Model.IMLH.Master;
+using Model;
 using FenraTo.Master;
 using FenraTo.MasterProxy;
 using System.Windows.Controls;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Ribbon;
 using DevExpress.Xpf.Grid;
-using LD.Model.IMLH.MetaServiceSystem;
 using System.Windows.Input;
 using System.Security.Cryptography;
-using LDAddon.bll.Helpers;
 #endregion
 namespace FenraTo.Master.ClientMaster.SplitDetailsModification
 {

@@ -8,29 +8,22 @@ using System.Windows.Controls;
 using System.Windows.Documents;
 using System.Windows.Ink;
 using System.Windows.Media.Animation;
-using LDMain.LDCompressor;
 using Microsoft.VisualBasic;
 using System.Data.SqlClient;
 using System.Reflection;
 using FenraTo.LDErrorWriter;
 using System.Windows.Threading;
-using LDControls;
 #endregion [0] Namespace CLR
 #region [0] Namespace DevExpress
 using DevExpress.Xpf.Grid;
 #endregion [0] Namespace DevExpress
 #region [0] Namespace Master
-using LDMain.MasterModels;
-using FenraTo.MasterProxy.ReferenceMaster;
-using LD.Model;
-using BLLMaster;
+using Model;
 using System.Windows.Controls.Primitives;
-using SolvoRa.Report;
 using DevExpress.XtraReports.UI;
 using AppControls;
 #endregion [0] Namespace Master
 #region [0] Namespace Helper
-using LDMain.LDControlHelper;
 using TalteTra;
 #endregion [0] Namespace Helper
 

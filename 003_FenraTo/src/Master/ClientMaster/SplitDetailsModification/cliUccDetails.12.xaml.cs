@@ -10,7 +10,6 @@ using System.Windows.Interactivity;
 using DevExpress.Xpf.Ribbon;
 using AppControls;
 using Model;
-using SolvoRa.Helpers;
 using DevExpress.Xpf.LayoutControl;
 using System.Windows.Media.Animation;
 using DevExpress.Xpf.Docking;
@@ -20,11 +19,8 @@ using DevExpress.Xpf.Editors;
 using System.Data;
 using DevExpress.Xpf.Core;
 using TalteTra;
-using Model.ExceptionMgmt;
-using SharpLibrary.Exceptions;
 using DevExpress.Xpf.Layout.Core;
 using System.Data.Common;
-using SolvoRa.Windows.Common;
 namespace FenraTo.Master.ClientMaster.SplitDetailsModification
 {
     public partial class cliUccDetails : BaseControl, IBaseControl

@@ -1,9 +1,8 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid.LookUp;
-using LD.Model;
-using FenraTo.ClientMaster.Helper;
 using Model;
+using FenraTo.ClientMaster.Helper;
 using System;
 using System.Windows;
 

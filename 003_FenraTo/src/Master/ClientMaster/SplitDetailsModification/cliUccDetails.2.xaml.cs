@@ -6,7 +6,6 @@ using DevExpress.Xpf.Editors.Popups;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
-using SolvoRa.Report;
 using FenraTo;
 using FenraTo.ClientMaster;
 using FenraTo.ClientMaster.Helper;
@@ -22,8 +21,6 @@ using System.Windows.Controls;
 using DevExpress.Xpf.Ribbon;
 using System.Windows.Media.Animation;
 using FenraTo.AddonProxy;
-using FenraTo.ChequeAccountsReceivableProxy;
-using FenraTo.FilesAndCheques;
 
 namespace FenraTo.Master.ClientMaster.SplitDetailsModification
 {

@@ -6,7 +6,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
 	using System.Windows;
 	using System.Windows.Controls;
 	using TalteTra;
-	using LD.Model;
+	using Model;
 	using Xceed.Wpf.Toolkit;
 	using DevExpress.Xpf.Editors;
 	using AppControls;
@@ -15,11 +15,8 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
 	using System.Reflection;
 	using FenraTo.LDErrorWriter;
 	using System.Diagnostics;
-	using FenraTo.Master.ClientUtilMaster;
 	using System.Windows.Forms;
-	using SolvoRa.Report;
 	using System.Windows.Interactivity;
-	using LDMain.Report;
 	using DevExpress.XtraReports.UI;
 	using DevExpress.Xpf.DocumentViewer;
 	using System.Runtime.Serialization.Formatters.Binary;
@@ -27,7 +24,6 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
 	using DevExpress.Mvvm.UI.Interactivity;
 	using Microsoft.Win32;
 	using System.Windows.Controls.Primitives;
-	using TalteTra;
 	
 	///<summary>
 	///Interaction logic for cliUccDetails.xaml

@@ -6,11 +6,9 @@ using System.Windows;
 using System.Windows.Controls;
 using AppControls;
 using TalteTra;
-using LD.Model;
-using Model = LD.Model;
+using Model;
 using FenraTo.LDErrorWriter;
-using LDAddon.bll;
-using SolvoRa.Master;
+using FenraTo.Master;
 using System.Net.NetworkInformation;
 using System.Reflection;
 

@@ -7,7 +7,6 @@ using AppControls;
 using FenraTo.MasterProxy;
 using DevExpress.Xpf.Editors;
 using System.Collections.Generic;
-using LDMain.LDMultiApp;
 using Model;
 using TalteTra;
 #endregion

@@ -1,18 +1,10 @@
 using AppControls;
-using SolvoRa.LDMain.Master.ClientMaster.SplitDetailsModification;
-using SolvoRa.LDMain.Master.ClientMaster.SplitDetailsModification.TopaContext;
-using LDMain.Bll.Common;
-using LDMain.Bll.Common.CommonBLL;
-using LDMain.Bll.Common.CommonBLL.InterfaceBLL;
-using LDMain.Bll.LDAddon.SplitDetail;
-using FenraTo.Master.ClientMaster.SplitDetailsModification.CommonHelpers;
-using LDMain.Model;
+using FenraTo.Master.ClientMaster.SplitDetailsModification;
+using Model;
 using System;
 using System.Windows;
 using DevExpress.Xpf.Editors;
 using System.Windows.Controls;
-using SolvoRa.LDMain.Printing;
-using LDMain.Bll.LDAddon.CommonBll.TopaContext;
 
 namespace FenraTo.Master.ClientMaster.SplitDetailsModification
 {

@@ -8,7 +8,6 @@ using System.Windows.Controls.Primitives;
 using System.Windows.Ink;
 using System.Windows.Input;
 using System.Windows.Media.Animation;
-using LDAddon.bll;
 using FenraTo.LDErrorWriter;
 using DevExpress.Xpf.Docking;
 using AppControls;

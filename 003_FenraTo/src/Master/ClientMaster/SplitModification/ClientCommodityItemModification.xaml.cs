@@ -9,10 +9,7 @@ using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
-using LD.Service.Helper;
-using LD.Service.Proxy;
 using FenraTo.AddonProxy;
-using LDMain.IService.Helper;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using Model;
@@ -84,7 +81,7 @@ namespace FenraTo.Master.ClientMaster.SplitModification
                 loWebSrv.Abort();
                 loWebSrv.getSearchMasterCompleted -= new EventHandler<getSearchMasterCompletedEventArgs>(mClient_getSearchMasterCompleted);
                 loWebSrv.GetClientCommItemUpdateCompleted -= new EventHandler<GetClientCommItemUpdateCompletedEventArgs>(loWebSrv_GetClientCommItemUpdateCompleted);
-                loWebSrv.getMasterDetailsCompleted -= new EventHandler<getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
+                loWebSrv.getMasterDetailsCompleted -= new EventHandler<FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);
                 loWebSrv.getOtherDetailsMasterCompleted -= new EventHandler<getOtherDetailsMasterCompletedEventArgs>(_MasterProxy_getOtherDetailsMasterCompleted);
                 loWebSrv = null;
             }
@@ -230,7 +227,7 @@ namespace FenraTo.Master.ClientMaster.SplitModification
             }
         }
 
-        void mClient_getMasterDetailsCompleted(object sender, getMasterDetailsCompletedEventArgs e)//Used to get the UCC category & UCC sub category
+        void mClient_getMasterDetailsCompleted(object sender, FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs e)//Used to get the UCC category & UCC sub category
         {
             List<ListContainer> _listcontainer = null;
             this.IsLoading = false;
@@ -562,7 +559,7 @@ namespace FenraTo.Master.ClientMaster.SplitModification
             // Both calls share one client. The handlers are attached before each async call so
             // completion is not missed.
             loWebSrv = ServiceFactory.CreateMasterClient();
-            loWebSrv.getMasterDetailsCompleted += new EventHandler<getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);//category,sub category and uccclientcategory
+            loWebSrv.getMasterDetailsCompleted += new EventHandler<FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs>(mClient_getMasterDetailsCompleted);//category,sub category and uccclientcategory
             loWebSrv.getMasterDetailsAsync(32, "");
             loWebSrv.getOtherDetailsMasterCompleted += new EventHandler<getOtherDetailsMasterCompletedEventArgs>(_MasterProxy_getOtherDetailsMasterCompleted);
             loWebSrv.getOtherDetailsMasterAsync(null);

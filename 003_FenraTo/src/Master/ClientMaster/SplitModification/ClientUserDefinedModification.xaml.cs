@@ -2,10 +2,9 @@ using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
-using LD.Model;
+using Model;
 using FenraTo.ClientMaster;
 using FenraTo.MasterProxy;
-using FenraTo.ServiceModelExtender;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -411,7 +410,7 @@ namespace FenraTo.Master.ClientMaster.SplitModification
 
         /// <param name="_LabelName">List of Label Field Name in Database</param>
         /// <returns>Return a list of Dynamic Fields</returns>
-        private List<MyStructure> getDynamicCollection(IList<LD.Model.GetLabelidentifierSC> _LabelName)
+        private List<MyStructure> getDynamicCollection(IList<Model.GetLabelidentifierSC> _LabelName)
         {
             List<MyStructure> _fields = new List<MyStructure>();
 
@@ -469,13 +468,13 @@ namespace FenraTo.Master.ClientMaster.SplitModification
             {
                 if (DeCompressor.Execute(e.Result, out labelList))
                 {
-                    var _mLabelName = new LD.Model.GetLabelidentifierSC();
+                    var _mLabelName = new Model.GetLabelidentifierSC();
                     IList<GetLabelidentifierSC> _mLabelidentifier = new List<GetLabelidentifierSC>();
                     // The labels are copied into new objects carrying only Labelidentifier and
                     // Nlabelnumber.
                     for (int index = 0; index < labelList.Count; index++)
                     {
-                        _mLabelidentifier.Add(new LD.Model.GetLabelidentifierSC()
+                        _mLabelidentifier.Add(new Model.GetLabelidentifierSC()
                         {
                             Labelidentifier = labelList[index].Labelidentifier,
                             Nlabelnumber = labelList[index].Nlabelnumber

@@ -12,18 +12,14 @@ using DevExpress.Xpf.Grid;
 using AppControls;
 using FenraTo.ClientMaster.Helper;
 using System.Security;
-using FenraTo.Master.ClientMaster.Reports;
 using System.ServiceModel;
 using System.Data;
 using System.Windows.Threading;
-using LD.Model.Master;
-using LD.Model.Reports;
 using MasterProxy = FenraTo.MasterProxy;
 using FenraTo.LDErrorWriter;
 using System.Collections.Generic;
 using TalteTra;
 using AddonProxy = FenraTo.AddonProxy;
-using TransactionProxy = LDMain.TransactionProxy;
 using DevExpress.Xpf.Grid.LookUp;
 
 using DevExpress.Xpf.Editors.Settings;
@@ -31,7 +27,6 @@ using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid.TreeList;
-using Model.Master.SplitModify;
 
 namespace FenraTo.Master.ClientMaster.SplitModification
 {

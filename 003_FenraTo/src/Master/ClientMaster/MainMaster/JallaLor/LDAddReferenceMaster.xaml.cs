@@ -13,8 +13,6 @@ using DevExpress.Xpf.Grid;
 using Model;
 
 using FenraTo.MasterProxy;
-using LDMain.Reports;
-using LDMain.Helpers;
 using FenraTo.LDErrorWriter;
 using DevExpress.XtraReports.UI;
 

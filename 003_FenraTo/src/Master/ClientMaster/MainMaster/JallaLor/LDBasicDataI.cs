@@ -8,7 +8,6 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
     using Proxy = FenraTo.MasterProxy;
 
     using FenraTo.Master.ClientMaster;
-    using Helpers;
     using Model;
     using System.Reflection;
     using System.Windows;

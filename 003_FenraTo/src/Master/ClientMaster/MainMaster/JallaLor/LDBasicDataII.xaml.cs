@@ -5,14 +5,9 @@ using System.Linq;
 using System.Windows.Controls;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors; using AppControls;
-using LD.Model;
-using LD.Model.UtilModel;
-using LD.UIHelpers;
-using LD.UIHelpers.LDCrypto;
+using Model;
 using System.Reflection;
-using LD.Properties;
 using System.Windows;
-using Model = LD.Model;
 using System.Globalization;
 using FenraTo.LDErrorWriter;
 

@@ -8,12 +8,10 @@ using AppControls;
 using System.Reflection;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;
-using LD.DataAccessLayer;
 using FenraTo.LDErrorWriter;
 using System.Windows;
 using System.Windows.Controls;
 using FenraTo.MasterProxy;
-using LD.AppControl;
 using Model;
 
 

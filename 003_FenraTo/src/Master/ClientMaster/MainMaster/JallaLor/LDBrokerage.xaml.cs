@@ -20,7 +20,6 @@ using DevExpress.Xpf.Grid;
 
 using DevExpress.Xpf.ConditionalFormatting;
 
-using DevExpress.Xpf.Grid;
 using System.Reflection;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraReports.UI;

@@ -2,7 +2,6 @@
 using DevExpress.Printing.Native;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;
-using LDAddon;
 using FenraTo;
 using System;
 using System.Collections.Generic;

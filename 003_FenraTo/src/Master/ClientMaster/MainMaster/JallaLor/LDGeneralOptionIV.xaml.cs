@@ -2,7 +2,7 @@ using AppControls;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
-using LDMain.Model;
+using Model;
 using FenraTo.MasterProxy;
 using System;
 using System.Collections.Generic;
@@ -15,8 +15,8 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
 {
     public partial class LDGeneralOptionIV : AppControls.BaseControl, AppControls.IBaseControl
     {
-        private Master.ClientMaster.App app =
-            (Master.ClientMaster.App)System.Windows.Application.Current;
+        private FenraTo.App app =
+            (FenraTo.App)System.Windows.Application.Current;
 
         /// <summary>
         /// The mode code from the application. "I" means insert, and an empty value means showing

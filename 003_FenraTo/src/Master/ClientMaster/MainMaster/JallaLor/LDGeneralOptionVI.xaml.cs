@@ -11,10 +11,8 @@ using System.Reflection;
 using System.ServiceModel;
 using DevExpress.Xpf.Core;
 using AppControls;
-using LDAddon.bll;
 using FenraTo.MasterProxy;
 using FenraTo.LDErrorWriter;
-using LD.Util;
 namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
 {
     public partial class LDGeneralOptionVI : BaseControl,IBaseControl

@@ -1,13 +1,8 @@
-using Db_Definition;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Layout.Core;
 using TalteTra;
-using LD.Model;
-using LDErrorWriter;
-using FenraTo.BackOffice.App_Code;
-using FenraTo.ErrorHelp;
-using FenraTo.MasterProxy;
 using Model;
+using FenraTo.MasterProxy;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -15,7 +10,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Reflection;
 using AppControls;
-using LDErrorWriter.ErrorHelp;
 
 namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
 {
