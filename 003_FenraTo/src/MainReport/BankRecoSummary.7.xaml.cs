@@ -9,7 +9,6 @@ using System.Windows.Media.Animation;
 using AppControls;
 using FenraTo.MainReportProxy;
 using FenraTo.AddonProxy;
-using LDObjectContainer;
 using System.Linq;
 using Model;
 
@@ -77,7 +76,7 @@ namespace FenraTo.MainReport
             GetFormDefaultSettings();
         }
 
-        void mOptionHistory_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void mOptionHistory_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
             mOptionHistory.GetRolesDetailsCompleted -= mOptionHistory_GetRolesDetailsCompleted;
             if (e.Error != null)

@@ -18,8 +18,7 @@ using System.IO.Compression;
 using DevExpress.Xpf.Bars;
 using Dxe = DevExpress.Xpf.Editors;
 using TalteTra;
-using LDAddon.bll;
-using LD.Model;
+using Model;
 
 
 namespace FenraTo.MainReport
@@ -27,7 +26,7 @@ namespace FenraTo.MainReport
     /// <summary>
     /// Interaction logic for BankRecoSummary.xaml
     /// </summary>
-    public partial class BankRecoSummary : BaseControl, IStyleConnector
+    public partial class BankRecoSummary : BaseControl
     {
 
         /// <summary>

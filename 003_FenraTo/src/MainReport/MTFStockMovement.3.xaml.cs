@@ -14,13 +14,10 @@ using System.Data;
 using FenraTo.LDErrorWriter;
 using Xceed.Wpf.Toolkit;
 using Model;
-using FenraTo.MasterEntry;
 using System.IO;
 using Microsoft.Win32;
 using DevExpress.Xpf.Printing;
-using FenraTo.TradeOperMasterProxy;
 using DevExpress.XtraPrinting;
-using FenraTo.MainReport.IPO;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Grid;
 
@@ -32,23 +29,9 @@ namespace FenraTo.MainReport
 
         #region Global Variable
 
-        List<CLDetMasterSC> _listPoanonpoaclient;
-        Boolean blfocus = false;
-        private MainReportProxy.MainReportsServiceClient mClient1;
-        private MasterProxy.MasterServiceClient _master;
-        string lcNseTranferfile = "";
-        List<getSettlementMaster> _listSettlementEntity;
-        List<tbllds> lstShortcutInfo = new List<tbllds>();
-        List<ListContainer> mlist;
-        bool refclick = false;
-        bool lbFileImport = false;
 
-        List<getClientlisttable> _listclient;
 
-        private OpenFileDialog objDialog;
-        Uploader oUpload;
 
-        string tcoptionname = "";
 
         #endregion Global Variable
 

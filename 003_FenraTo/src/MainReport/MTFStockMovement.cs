@@ -18,9 +18,7 @@ using System.Collections.Concurrent;
 
 using Model;
 
-using SolvoRa.Report;
 using AppControls;
-using FenraTo.AddonService;
 
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
@@ -28,9 +26,7 @@ using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Controls;
 using TalteTra;
-using TalteTra.General;
 
-using MelriFen;
 
 using DataColumn = System.Data.DataColumn;
 using MessageBoxButton = System.Windows.MessageBoxButton;
@@ -38,11 +34,10 @@ using MessageBoxResult = System.Windows.MessageBoxResult;
 
 using System.Windows.Threading;
 
-using TalteTra.Controls;
 
 using FenraTo.AddonProxy;
 
-using Helper = SolvoRa.Report.Helper;
+using Helper = FenraTo.Helper;
 #endregion
 
 namespace FenraTo.MainReport
@@ -360,18 +355,16 @@ namespace FenraTo.MainReport
             {
                 // Exceptions are only logged, so the popup may stay open and IsLoading may stay
                 // set if the failure happens before those lines run.
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion "search"
 
-        RadioButton ctrl;
         private void chkUDS_LostFocus(object sender, RoutedEventArgs e)
         {
             ctrl = (RadioButton)sender;
             ctrl.BorderBrush = new SolidColorBrush(Colors.Transparent);
         }
-        RadioButton ctrl1;
         private void chkUDS_GotFocus(object sender, RoutedEventArgs e)
         {
             ctrl1 = (RadioButton)sender;

@@ -8,23 +8,19 @@ namespace FenraTo.MainReport.StatutoryReports
     using AppControls;
     using DayToDayProxy;
     using DevExpress.Xpf.Editors;
-    using LD.Model;
-    using LD.Model.Common;
+    using Model;
     using FenraTo.AddonProxy;
     using FenraTo.CustomControl;
     using FenraTo.DayToDayProxy;
     using FenraTo.MainReportProxy;
-    using LDMain.ProgressReport;
     using FenraTo.QueryDataProxy;
     using FenraTo.ReportDataProxy;
     using FenraTo.ReportProgressDuplexProxy;
+    using tblld = Model.tblld;
     public partial class STTAnnexurePrintOut : BaseControl, IBaseControl
     {
         private List<Booktype> _BookType;
         private List<getExchangemaster> loExchange;
-        private CheckEdit chkEntireBranch;
-        private CheckEdit chkentirezone;
-        private CheckEdit chkentireRegion;
         private bool CheckPDFStaus;
         private ErrorWindow.Result lcMsgType;
         #region "Constructor BrokerageD2664"

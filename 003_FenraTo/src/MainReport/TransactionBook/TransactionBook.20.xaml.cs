@@ -8,24 +8,14 @@ using System.Windows.Controls;
 using System.Windows.Input;
 using System.Windows.Threading;
 using AppControls;
-using AppControls.ErrorWindow;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
-using LD.Components;
-using LD.CoreData;
 using TalteTra;
-using LD.Model;
-using SolvoRa.UtilityModules;
-using SolvoRa.Validations;
-using SolvoRa.Windows;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
-using FenraTo.LDReportModules.Reports;
 using FenraTo.ReportDataProxy;
-using FenraTo.Web.Reports;
 using DevExpress.Xpf.Charts;
-using FenraTo.Web;
 using DevExpress.Xpf.PdfViewer;
 using System.ComponentModel;
 using DevExpress.Xpf.Bars;
@@ -33,7 +23,6 @@ using DevExpress.XtraPrinting.Preview;
 using System.Data;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Editors.Settings;
-using AldeRia.bll.BLLTreasury.ClientSearch;
 using DevExpress.Mvvm;
 using DevExpress.XtraReports.UI;
 using Model;
@@ -41,13 +30,9 @@ using System.Windows.Controls.Primitives;
 using FenraTo.MainReportProxy;
 using DevExpress.Xpf.Editors;
 using FenraTo.AddonProxy;
-using LD.Admin;
 using System.Reflection;
-using FenraTo.BankMasterProxy;
-using FenraTo.Validations;
 using FenraTo.QueryDataProxy;
 using System.Security;
-using AldeRia.MasterDataModels;
 using DevExpress.XtraRichEdit;
 
 namespace FenraTo.MainReport.TransactionBook
@@ -57,7 +42,7 @@ namespace FenraTo.MainReport.TransactionBook
     /// </summary>
     public partial class TransactionBook : BaseControl, IBaseControl
     {
-        private void mWindowRep_getDosNBFCRegisterCompleted(object sender, getDosNBFCRegisterCompletedEventArgs e)
+        private void mWindowRep_getDosNBFCRegisterCompleted(object sender, FenraTo.ReportDataProxy.getDosNBFCRegisterCompletedEventArgs e)
         {
             try
             {
@@ -91,7 +76,7 @@ namespace FenraTo.MainReport.TransactionBook
             }
         }
 
-        private void mWindowRep_getDosDematregisterCompleted(object sender, getDosDematregisterCompletedEventArgs e)
+        private void mWindowRep_getDosDematregisterCompleted(object sender, FenraTo.ReportDataProxy.getDosDematregisterCompletedEventArgs e)
         {
             try
             {
@@ -519,7 +504,7 @@ namespace FenraTo.MainReport.TransactionBook
             }
         }
 
-        private void objService_GetExchangeDetailsCompleted(object sender, GetExchangeDetailsCompletedEventArgs e)
+        private void objService_GetExchangeDetailsCompleted(object sender, FenraTo.QueryDataProxy.GetExchangeDetailsCompletedEventArgs e)
         {
             objService.GetExchangeDetailsCompleted -= objService_GetExchangeDetailsCompleted;
             IsLoading = false;

@@ -1,0 +1,39 @@
+// Stand-in: compile-time stand-in for the DevExpress WPF library: members the full trial compile of 003
+// (and the requests of the parts using it) asked for. They hold values only.
+using System;
+using System.Windows;
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class ButtonEdit
+    {
+        public object Content { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public class BaseContainerValidateEditorEventArgs : EventArgs
+    {
+        public object Value { get; set; }
+        public bool IsValid { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Editors.DataPager
+{
+    // The view a DataPager pages through: the items of the list it was made from.
+    public class PagedCollectionView : System.Collections.Generic.IEnumerable<object>
+    {
+        private readonly System.Collections.Generic.List<object> items = new System.Collections.Generic.List<object>();
+
+        public PagedCollectionView(System.Collections.IEnumerable source)
+        {
+            if (source != null)
+                foreach (object item in source) items.Add(item);
+        }
+
+        public System.Collections.Generic.IEnumerator<object> GetEnumerator() { return items.GetEnumerator(); }
+        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return items.GetEnumerator(); }
+    }
+}
