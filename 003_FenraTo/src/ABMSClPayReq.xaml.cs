@@ -17,7 +17,6 @@ using DevExpress.Xpf.Core.ConditionalFormatting;
 using FenraTo.ServiceReference1;
 using DevExpress.Xpf.Printing;
 using System.Reflection;
-using LDDisplay;
 using DevExpress.Xpf.Data;
 using System.Globalization;
 using DevExpress.Xpf.Grid.LookUp;

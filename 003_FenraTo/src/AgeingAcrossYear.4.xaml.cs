@@ -15,7 +15,6 @@ using System.Diagnostics;
 using FenraTo.LDErrorWriter;
 using Model;
 using AppControls;
-using Helpers;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraReports.UI.Native;
 namespace FenraTo

@@ -1,8 +1,5 @@
 using AppControls;
-using LD.Model;
-using LD.Printing;
-using SolvoRa.Report;
-using LDMain.Model;
+using Model;
 using System;
 using System.ServiceModel;
 using System.Windows;
@@ -10,9 +7,7 @@ using System.Xml.Linq;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrinting;
-using LD.Connect;
 using Xceed.Wpf.Toolkit;
-using MessageControl = LD.Message.MessageControl;
 
 namespace FenraTo
 {

@@ -13,22 +13,17 @@ using System.Linq;
 using System.IO;
 using Microsoft.VisualBasic;
 using DevExpress.Xpf.Printing;
-using WELVAVEX.Model;
 using FenraTo.Common;
 using FenraTo.LDErrorWriter;
 using System.Reflection;
 using DevExpress.Xpf.Charts;
 using DevExpress.Xpf.LayoutControl;
-using SolvoRa.Report;
 using FenraTo.ServiceReference1;
 using FenraTo.DayToDayProxy;
 using FenraTo.MainReportProxy;
 using FenraTo.MISReportProxy;
-using LDMain.ReportProxy;
 using Model;
-using LDAddonSaveXml;
 using DevExpress.Xpf.NavBar;
-using LDSaveXml;
 #endregion
 
 namespace FenraTo

@@ -7,14 +7,10 @@ using System.Windows.Controls;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.TreeList;
 using LD;
-using LD.Common;
-using LD.Common.RemoteSettingUtility;
 using TalteTra;
-using LD.Model;
 using Model;
 using FenraTo.Common;
 using DevExpress.Xpf.Editors;
-using SolvoRa.LDAccounts.Master;
 
 namespace FenraTo
 {

@@ -9,7 +9,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 using Model;
-using Lad.Bll;
 using System.ComponentModel;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;

@@ -4,7 +4,6 @@ using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
-using LD.Model;
 using Model;
 using System.Reflection;
 using System.Data;
@@ -13,7 +12,6 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraReports;
 using DevExpress.XtraReports.UI;
-using LDPrintLib;
 using System.Text;
 using System.ServiceModel.Channels;
 using System.ServiceModel;
@@ -22,15 +20,13 @@ using System.Windows.Controls.Primitives;
 using AppControls;
 
 using System.Xml.Linq;
-using SharpZipLib.Zip;
-using CusData;
+using ICSharpCode.SharpZipLib.Zip;
 using System.Windows.Threading;
 using FenraTo.DayToDay.NoDelivery;
 using System.Diagnostics;
 using System.Data.Common;
 
 using System.Xml.Serialization;
-using LD.ServiceInstance;
 
 namespace FenraTo
 {

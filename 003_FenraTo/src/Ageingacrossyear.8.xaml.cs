@@ -12,7 +12,6 @@ using DevExpress.Xpf.Editors.Settings;
 using AppControls;
 
 using System.Windows.Threading;
-using LDAddon.bll;
 using System.Windows.Media.Animation;
 using System.ServiceModel;
 using FenraTo.DayToDayProxy;

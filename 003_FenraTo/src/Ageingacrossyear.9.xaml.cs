@@ -8,15 +8,13 @@ using System.Windows.Controls;
 using System.Windows.Input;
 
 using AppControls;
-using FlyouT = AppControls.Flyout;
 
 using FenraTo.ServiceReference1;
 using TalteTra;
 using DevExpress.Xpf.Charts;
 using DevExpress.Xpf.Editors;
-using LD.Model;
+using Model;
 using System.Xml.Linq;
-using BillSaveLoad;
 using System.Data;
 namespace FenraTo
 {

@@ -14,8 +14,6 @@ using System.Data;
 using System.IO.IsolatedStorage;
 using System.IO;
 using FenraTo.AddonProxy;
-using AppControls.Helper;
-using FenraTo.Common.ConfirmationWindow;
 using System.Globalization;
 using Microsoft.Win32;
 using System.ComponentModel.Design;

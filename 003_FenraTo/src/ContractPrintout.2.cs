@@ -11,20 +11,13 @@ using System.Windows.Ink;
 using System.Data.SqlClient;
 using System.IO;
 using LD;
-using LDAddon;
 using DevExpress.Xpf.Printing;
 using System.Windows.Interop;
 using System.Windows.Markup;
 using AppControls;
 using FenraTo.DraleVik;
-using LD.DataContracts;
 using Model;
-using SolvoRa.Models;
-using LDMain.DraleVikProxys;
-using LDMain.KeystoneQueries;
 using DevExpress.XtraReports.UI;
-using LDMain.KeystoneReports;
-using SolvoRa.Utilities;
 using FenraTo.MainReportProxy;
 
 namespace FenraTo

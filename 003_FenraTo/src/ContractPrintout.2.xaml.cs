@@ -13,7 +13,6 @@ using AppControls;
 using Model;
 using Xceed.Wpf.Toolkit;
 using System.Reflection;
-using LDErrorWriter;
 using System.Text;
 using DevExpress.Xpf.Controls;
 using System.ServiceModel;

@@ -6,7 +6,6 @@ using System.Windows.Controls;
 using System.Windows.Documents;
 using System.ServiceModel;
 using AppControls;
-using BLL;
 using System.Windows.Interop;
 using System.Globalization;
 using Microsoft.VisualBasic;
@@ -21,9 +20,7 @@ using Model;
 using System.IO;
 
 using FenraTo.ReportDataProxy;
-using LDAddon.bll;
 using FenraTo.LDErrorWriter;
-using FenraTo.GSTJsonDataProxy;
 
 namespace FenraTo
 {

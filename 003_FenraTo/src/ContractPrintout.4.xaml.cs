@@ -14,17 +14,12 @@ using DevExpress.XtraReports.UI;
 using System.Configuration;
 using System.ServiceModel;
 using System.ServiceModel.Channels;
-using LDMain.ReportProxy;
 using Model;
 using System.Windows.Controls.Primitives;
-using LDMain.ReportParameters;
 using DevExpress.Xpf.Dialogs;
 using FenraTo.ReportDataProxy;
-using LDMain.RiskReportProxy;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Editors;
-using LDMain.ProgressServiceProxy;
-using LDMain.ProgressLicReportProxy;
 using FenraTo.ReportProgressDuplexProxy;
 
 namespace FenraTo
@@ -485,7 +480,7 @@ namespace FenraTo
         /// Status pushed by the report service arrives as a serialized list, which is deserialized
         /// and applied to the grid.
         /// </summary>
-        private void loRpt_PDFGenerates(SolvoRa.Report.ReportService.ReportStatusByre ReportStatus)
+        private void loRpt_PDFGenerates(ReportStatusByre ReportStatus)
         {
             List<ReportStatus> Reportstatus = new List<ReportStatus>();
             Reportstatus = (List<ReportStatus>)Serialization.Server.Deserialize(ReportStatus.ClientDetails);

@@ -6,7 +6,6 @@ using System.Windows;
 using AppControls;
 using Model;
 using FenraTo.ReportDataProxy;
-using LDMain.DataSetReports;
 using DevExpress.Data;
 using System.Windows.Controls;
 using System.ServiceModel;

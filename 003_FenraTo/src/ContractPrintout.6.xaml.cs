@@ -4,15 +4,8 @@ using System.Reflection;
 using System.Windows;
 using AppControls;
 using DevExpress.Mvvm.Native;
-using LD.LDContractReport;
-using LD.LDOpenFileDlg;
-using LD.LDVoucher.PartyWisePaymentReceipt;
-using LD.WCFHelpers;
-using LDMain.App_Code;
 using FenraTo.DuplexProxy;
 using FenraTo.LDErrorWriter;
-using LDMain.Web.Reports;
-using ReportModelMain;
 
 namespace FenraTo
 {

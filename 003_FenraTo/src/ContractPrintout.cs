@@ -20,20 +20,12 @@ namespace FenraTo {
     using System.IO;
     using System.Linq;
     using System.Windows.Markup;
-    using LD.Localization;
     using AppControls ;
-    using AppControls.DataGrid ;
     using System.Resources ;
-    using LD.Resources;
     using DevExpress.Xpf.Bars;
-    using LDMain.ClientReportsProxy;
     
-    using LDAddon.bll;
-    using AppControls.Charts;
-    using AppControls.Extensions;
     using FenraTo.DraleVik;
     using Microsoft.VisualBasic ;
-    using AppControls.LC19 ;
    
     #endregion
 

@@ -18,15 +18,11 @@ using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Editors.Validation.Native;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Printing;
-using LD.Model;
-using LDAddon.bll;
-using SolvoRa.Report;
+using Model;
 using FenraTo.AddonProxy;
 using FenraTo.Common;
-using FenraTo.Common.ConfirmationWindow;
 using FenraTo.LDErrorWriter;
 using FenraTo.MISReportProxy;
-using LDMain.ServerSerialization;
 using DevExpress.Xpf.Grid.LookUp;
 using TalteTra;
 
@@ -125,7 +121,7 @@ namespace FenraTo
                 ccboProdCat.KeyDown += new KeyEventHandler(ccboProdCat_KeyDown);
 
                 loWebSrv = ServiceFactory.CreateMISReportsClient();
-                loWebSrv.getMasterDetailsCompleted += new EventHandler<getMasterDetailsCompletedEventArgs>(loWebSrv_getMasterDetailsCompleted);
+                loWebSrv.getMasterDetailsCompleted += new EventHandler<MISReportProxy.getMasterDetailsCompletedEventArgs>(loWebSrv_getMasterDetailsCompleted);
                 loWebSrv.getMasterDetailsAsync("DebtorsCre2125", null);
 
                 Width = Width * 3;
@@ -165,7 +161,7 @@ namespace FenraTo
 
         #region for service calls
 
-        void loWebSrv_getMasterDetailsCompleted(object sender, getMasterDetailsCompletedEventArgs e)
+        void loWebSrv_getMasterDetailsCompleted(object sender, MISReportProxy.getMasterDetailsCompletedEventArgs e)
         {
             loWebSrv.getMasterDetailsCompleted -= loWebSrv_getMasterDetailsCompleted;
             mContainer = new List<ListContainer>();
@@ -1339,7 +1335,7 @@ namespace FenraTo
             if (loWebSrv != null)
             {
                 loWebSrv.Abort();
-                loWebSrv.getMasterDetailsCompleted -= new EventHandler<getMasterDetailsCompletedEventArgs>(loWebSrv_getMasterDetailsCompleted);
+                loWebSrv.getMasterDetailsCompleted -= new EventHandler<MISReportProxy.getMasterDetailsCompletedEventArgs>(loWebSrv_getMasterDetailsCompleted);
                 loWebSrv.getDebtCredtAnalysisCompleted -= new EventHandler<getDebtCredtAnalysisCompletedEventArgs>(loWebSrv_getDebtCredtAnalysisCompleted);
                 loWebSrv.DebtCrdtSaveCompleted -= new EventHandler<DebtCrdtSaveCompletedEventArgs>(loWebSrv_DebtCrdtSaveCompleted);
                 loWebSrv = null;

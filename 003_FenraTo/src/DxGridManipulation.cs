@@ -1,7 +1,7 @@
 using AppControls;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Grid;
-using LD.Model;
+using Model;
 using SolvoRa;
 using System;
 using System.Collections.Generic;

@@ -9,7 +9,7 @@ using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Docking.Base;
 using DevExpress.Xpf.Grid;
-using SolvoRa.Helpers;
+using AppControls.Helpers;
 using Xceed.Wpf.Toolkit;
 
 namespace FenraTo

@@ -25,19 +25,13 @@ using AddonSvcs = FenraTo.QueryDataProxy;
 using System.ServiceModel.Channels;
 using DevExpress.Utils.Drawing;
 using AddonServices = FenraTo.AddonProxy;
-using openofficeservice = LDMain.DocumentTransformServiceProxy;
-using ClientDataService;
 using AppControls;
 using System.Reflection.Emit;
 using System.Security.Cryptography;
 using ICSharpCode.SharpZipLib.Zip;
-using ServiceReference1;
 using DevExpress.Data;
 using System.ComponentModel;
 using System.Xml.Serialization;
-using LDAddon;
-using LDMain.ViewModel;
-using LDMain.Models;
 using DevExpress.Xpf.Controls;
 
 namespace FenraTo

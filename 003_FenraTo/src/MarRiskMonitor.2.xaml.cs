@@ -8,7 +8,6 @@ namespace FenraTo
     using DevExpress.Xpf.Grid;
     using DevExpress.Xpf.Printing;
     using TalteTra;
-    using LDAddon.bll;
     using Microsoft.Win32;
     using Model;
     using QueryDataProxy;

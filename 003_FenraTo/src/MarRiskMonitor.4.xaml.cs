@@ -17,7 +17,6 @@ using AppControls;
 using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Editors.Validation.Native;
-using SolvoRa.Report;
 using TalteTra;
 using Model;
 using DevExpress.XtraReports.UI;
@@ -26,7 +25,6 @@ using DevExpress.Xpf.Core;
 using FenraTo.LDErrorWriter;
 using SolvoRa;
 using FenraTo.AddonProxy;
-using LDAddon.bll;
 using FenraTo.ServiceReference1;
 
 namespace FenraTo

@@ -12,9 +12,7 @@ using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Grid.Printing;
 using ICSharpCode.SharpZipLib.Zip;
 using LD;
-using LDAddon.bll;
 using Microsoft.VisualBasic;
-using MessageBox = AppControls.MessageBox;
 
 
 

@@ -24,10 +24,8 @@ using DevExpress.XtraRichEdit;
 using DevExpress.XtraRichEdit.Layout;
 using DevExpress.XtraReports.UI;
 using TalteTra;
-using AldeRia.bll;
-using LD.Model;
+using Model;
 using DevExpress.Xpf.LayoutControl;
-using LD.NavigationExtension;
 using AppControls;
 using FenraTo.Common;
 #endregion

@@ -16,6 +16,7 @@ using FenraTo.ServiceReference1;
 using FenraTo.QueryDataProxy;
 using FenraTo.AddonProxy;
 using System.ServiceModel;
+using DevExpress.Xpf.Editors;
 
 namespace FenraTo
 {

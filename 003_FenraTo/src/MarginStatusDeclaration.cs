@@ -25,6 +25,7 @@ using FenraTo.DayToDayProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.DuplexProxy;
 using FenraTo.CustomControl;
+using tblld = Model.tblld;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Validation;
 using DevExpress.Xpf.Editors.Validation.Native;
@@ -34,7 +35,6 @@ using DevExpress.Utils.Extensions;
 
 using DevExpress.Xpf.Printing;
 using Xceed.Wpf.Toolkit;
-using LDMain.Web.Reports;
 using System.Windows.Media.Effects;
 namespace FenraTo
 {
@@ -75,6 +75,10 @@ namespace FenraTo
         String DigDownLocation = @"d:\ldoutput\";
         private List<GetOutputFormat> loOutputFormat = new List<GetOutputFormat>();
         private List<GetNamingConvention> loNamingConvention = new List<GetNamingConvention>();
+        public class GetNamingConvention
+        {
+            public string NAMINGCONVENTION { get; set; }
+        }
         private List<GetExchangeSelection> loExchangeSelection = new List<GetExchangeSelection>();
         private Model.benoperation _benoperation = new Model.benoperation();
 

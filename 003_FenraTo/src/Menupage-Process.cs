@@ -541,28 +541,28 @@ namespace FenraTo
                 // Each Hirerchymaster case passes a level label. The screen is set up by that
                 // text, so each label must match what the screen expects.
                 case "brsubcharge2590":
-                    childForm = new FenraTo.SubscriptionDebitChg();
+                    childForm = new FenraTo.PersonalAddonII.SubscriptionDebitChg();
                     break;
                 case "brHeirarchyM2851":
-                    childForm = new FenraTo.Hirerchymaster("National Head");
+                    childForm = new FenraTo.PersonalAddonII.Hirerchymaster("National Head");
                     break;
                 case "brHeirarchyM2852":
-                    childForm = new FenraTo.Hirerchymaster("Regional Head");
+                    childForm = new FenraTo.PersonalAddonII.Hirerchymaster("Regional Head");
                     break;
                 case "brHeirarchyM2853":
-                    childForm = new FenraTo.Hirerchymaster("Regional Manager");
+                    childForm = new FenraTo.PersonalAddonII.Hirerchymaster("Regional Manager");
                     break;
                 case "brHeirarchyM2854":
-                    childForm = new FenraTo.Hirerchymaster("Area Manager");
+                    childForm = new FenraTo.PersonalAddonII.Hirerchymaster("Area Manager");
                     break;
                 case "brHeirarchyM2855":
-                    childForm = new FenraTo.Hirerchymaster("Branch Manager");
+                    childForm = new FenraTo.PersonalAddonII.Hirerchymaster("Branch Manager");
                     break;
                 case "brHeirarchyM2856":
-                    childForm = new FenraTo.Hirerchymaster("Cluster Head");
+                    childForm = new FenraTo.PersonalAddonII.Hirerchymaster("Cluster Head");
                     break;
                 case "brHeirarchyM2857":
-                    childForm = new FenraTo.Hirerchymaster("Team Manager");
+                    childForm = new FenraTo.PersonalAddonII.Hirerchymaster("Team Manager");
                     break;
                 case "brPersonalAd2400":
                     childForm = new FenraTo.PersonalAddonII.IVRMasterDetails();
@@ -3457,11 +3457,11 @@ namespace FenraTo
                     break;
 
                 case "brDalvezoRe2271":
-                    childForm = new FenraTo.ChequeReturnDetails();
+                    childForm = new FenraTo.PersonalAddonII.ChequeReturnDetails();
                     break;
 
                 case "brDalvezoRe2387":
-                    childForm = new FenraTo.ChequeReturnAuditDetails();
+                    childForm = new FenraTo.PersonalAddonII.ChequeReturnAuditDetails();
                     break;
                 case "brDalvezoRe2218":
                     childForm = new DayToDay.BankReconcilationDetails.CMSImport("brReceiptImport");

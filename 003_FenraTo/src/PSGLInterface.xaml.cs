@@ -12,7 +12,7 @@ using DevExpress.XtraPrinting;
 using DevExpress.XtraReports.UI;
 using System.Text;
 using System.Windows.Controls;
-using LD.Model;
+using Model;
 
 namespace FenraTo
 {

@@ -9,14 +9,9 @@ using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Core;
 using Model;
 using TalteTra;
-using TalteTra.Display;
 using FenraTo.LDErrorWriter;
-using SolvoRa.CommonCtrl;
 using DevExpress.Xpf.Editors;
-using LDAddon.bll.LDCompressor;
-using TalteTra.Serialization;
 using FenraTo.MISReportProxy;
-using TalteTra.Compress;
 
 namespace FenraTo
 {

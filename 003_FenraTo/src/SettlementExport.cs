@@ -14,17 +14,13 @@ using DevExpress.Xpf.Editors.Expressions;
 using System.IO.Compression;
 using SolvoRa;
 using AppControls;
-using SolvoRa.Common;
-using SolvoRa.Report;
+using FenraTo.Common;
 using FenraTo.ServiceReference1;
 using Model;
 using DevExpress.Xpf.Ribbon;
 using DevExpress.Xpf.NavBar;
 using DevExpress.Xpf.Charts;
 using DevExpress.Mvvm.Native;
-using LD.Model;
-using LD.ORM;
-using LD.BLL;
 
 namespace FenraTo
 {

@@ -5,7 +5,6 @@ using DevExpress.Xpf.Printing;
 using FenraTo;
 using AppControls;
 using System.Collections.Generic;
-using FenraTo.DAL;
 using System.Security.Cryptography.X509Certificates;
 using System.Reflection;
 

@@ -1,4 +1,4 @@
-using LD.Model;
+using Model;
 using DevExpress.XtraReports.UI;
 using System.Windows;
 namespace FenraTo

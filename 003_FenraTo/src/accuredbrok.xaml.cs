@@ -283,9 +283,9 @@ namespace FenraTo
             }
         }
 
-        private void loWebSrv1_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        private void loWebSrv1_GetRolesDetailsCompleted(object sender, QueryDataProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            loWebSrv1.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(loWebSrv1_GetRolesDetailsCompleted);
+            loWebSrv1.GetRolesDetailsCompleted -= new EventHandler<QueryDataProxy.GetRolesDetailsCompletedEventArgs>(loWebSrv1_GetRolesDetailsCompleted);
             if (e.Error != null)
                 MessageHelper.Show(e.Error);
             else if (e.Result != null && e.Result.Count > 0)
@@ -628,7 +628,7 @@ namespace FenraTo
             // Refresh is enabled.
             if (loWebSrv1 == null)
                 loWebSrv1 = ServiceFactory.CreateQuanevoDataClient();
-            loWebSrv1.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(loWebSrv1_GetRolesDetailsCompleted);
+            loWebSrv1.GetRolesDetailsCompleted += new EventHandler<QueryDataProxy.GetRolesDetailsCompletedEventArgs>(loWebSrv1_GetRolesDetailsCompleted);
             loWebSrv1.GetRolesDetailsAsync("ACCUREDREALIZEDBROKERAGE", "", "");
         }
         #endregion
@@ -660,7 +660,7 @@ namespace FenraTo
             {
                 loWebSrv1.Abort();
                 loWebSrv1.getBrokergeDetailsCompleted -= new EventHandler<getBrokergeDetailsCompletedEventArgs>(loWebSrv1_getBrokergeDetailsCompleted);
-                loWebSrv1.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(loWebSrv1_GetRolesDetailsCompleted);
+                loWebSrv1.GetRolesDetailsCompleted -= new EventHandler<QueryDataProxy.GetRolesDetailsCompletedEventArgs>(loWebSrv1_GetRolesDetailsCompleted);
                 loWebSrv1 = null;
             }
             if (loSrv != null)

@@ -7,7 +7,6 @@ using System.Windows;
 using System.Windows.Media.Effects;
 
 using FenraTo.AddonProxy;
-using LDMain.Reports;
 using TalteTra;
 
 using DevExpress.Xpf.Bars;

@@ -8,7 +8,6 @@ using DevExpress.Xpf.Grid;
 using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
-using LDGlobal.Shared;
 using FenraTo.Common;
 
 namespace FenraTo
