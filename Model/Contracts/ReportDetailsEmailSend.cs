@@ -51,5 +51,14 @@ namespace Model
             get { return m_cStatus; }
             set { SetValue(ref m_cStatus, value, "cStatus"); }
         }
+
+        private string m_cReportName;
+
+        [DataMember]
+        public string cReportName
+        {
+            get { return m_cReportName; }
+            set { SetValue(ref m_cReportName, value, "cReportName"); }
+        }
     }
 }

@@ -237,7 +237,7 @@ namespace AppControls
     /// <summary>
     ///   Enumeration for Calling Button Style The Display Of Image Shown in Grid View
     /// </summary>
-    public enum CRUDStyle { None, Default, OnlyEdit, OnlySave, NoDelete, NoEdit, OnlyEditDelete, OnlySaveAndDelete };
+    public enum CRUDStyle { None, Default, OnlyEdit, OnlySave, NoDelete, NoEdit, OnlyEditDelete, OnlySaveAndDelete, Add, Edit, Reset };
 
     /// <summary>
     ///   Enumeration for Calling Form->Container Type  type of form container

@@ -30,6 +30,17 @@ namespace AppControls
     [ContentProperty("UserContent")]
     public class BaseControl : UserControl, IDisposable
     {
+        /// <summary>
+        /// Takes the screen out of the element that holds it (MenuPage, when a single-instance
+        /// screen closes).
+        /// </summary>
+        public void RemoveFromVisualTree()
+        {
+            if (Parent is System.Windows.Controls.Panel) ((System.Windows.Controls.Panel)Parent).Children.Remove(this);
+            else if (Parent is System.Windows.Controls.ContentControl) ((System.Windows.Controls.ContentControl)Parent).Content = null;
+            else if (Parent is System.Windows.Controls.Decorator) ((System.Windows.Controls.Decorator)Parent).Child = null;
+        }
+
         string _UID, _menuName;
         bool _isLoading;
         bool isLoaded = false;

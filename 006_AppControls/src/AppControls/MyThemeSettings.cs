@@ -10,9 +10,10 @@ namespace AppControls
     /// Written from its callers; the original class is not in the source. ApplicationSettings calls
     /// SetTheme when CurrentTheme changes, MyWindowNavigator paints with GetCurrentThemeColor, and
     /// 003's MenuPage creates an instance and listens to BeforeThemeChange (setting IsHandled
-    /// holds the change back) and AfterThemeChange.
+    /// holds the change back) and AfterThemeChange. MenuPage also shows it in its theme tab, sets a
+    /// theme through an instance, and disposes it.
     /// </summary>
-    public class MyThemeSettings
+    public class MyThemeSettings : System.Windows.Controls.UserControl, IDisposable
     {
         static readonly List<MyThemeSettings> Instances = new List<MyThemeSettings>();
 
@@ -22,6 +23,23 @@ namespace AppControls
         public MyThemeSettings()
         {
             Instances.Add(this);
+        }
+
+        public void SetTheme(object vThemeName)
+        {
+            SetTheme(Convert.ToString(vThemeName));
+        }
+
+        /// <summary>
+        /// The theme tab's pictures of the themes are not in the source, so there is nothing to show.
+        /// </summary>
+        public void GetThemeImage()
+        {
+        }
+
+        public void Dispose()
+        {
+            Instances.Remove(this);
         }
 
         public static void SetTheme(string vThemeName)

@@ -11,7 +11,12 @@ namespace AppControls
         None,
         Fade, Width, Height, Fly,
         Rotate, Rotate3DHorizontal, Rotate3DVertical,
-        Custom
+        Custom,
+        // names the screens give that no animation here plays
+        Both, Bottom, Bounce, Centre, DropUp, ExpandDown, FadeIn, FadeInOut, Flight, Flip,
+        FromBottom, FromTop, FromTopLeft, Scale, ScaleDown, ScaleToEllipse, Slide, SlideAndFade,
+        SlideDown, SlideFromTop, SlideInFromTop, SlideUp, ZoomFromTop, ZoomIn, ZoomInOut,
+        ZoomIntoScreenCenter
     }
 
 }

@@ -64,7 +64,6 @@ namespace DevExpress.Xpf.Docking
 
     public partial class LayoutPanel : DevExpress.Xpf.Docking.BaseLayoutItem
     {
-        public object Caption { get; set; }
         public bool AllowClose { get; set; }
         public System.Windows.GridLength ItemHeight { get; set; }
         public bool ShowCaption { get; set; }

@@ -5,9 +5,14 @@ using System.Windows;
 
 namespace DevExpress.Xpf.Editors
 {
-    public partial class ButtonEdit
+    public partial class TextEdit
     {
         public object Content { get; set; }
+    }
+
+    public partial class ProgressBarEdit
+    {
+        public bool ShowText { get; set; }
     }
 }
 
@@ -35,5 +40,43 @@ namespace DevExpress.Xpf.Editors.DataPager
 
         public System.Collections.Generic.IEnumerator<object> GetEnumerator() { return items.GetEnumerator(); }
         System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return items.GetEnumerator(); }
+    }
+}
+
+namespace DevExpress.Xpf.Docking
+{
+    public partial class BaseLayoutItem
+    {
+        public object Caption { get; set; }
+        public object TabCaption { get; set; }
+    }
+
+    public partial class DocumentGroup
+    {
+        public event DevExpress.Xpf.Docking.Base.SelectedItemChangedEventHandler SelectedItemChanged;
+    }
+}
+
+namespace DevExpress.Xpf.Ribbon
+{
+    public partial class RibbonControl
+    {
+        public bool IsMinimized { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Charts
+{
+    public partial class Series
+    {
+        public System.Collections.ObjectModel.ObservableCollection<SeriesPoint> Points { get; } = new System.Collections.ObjectModel.ObservableCollection<SeriesPoint>();
+    }
+}
+
+namespace DevExpress.Xpf.Grid
+{
+    public partial class GridControl
+    {
+        public int GetHandleByListIndex(int listIndex) { return listIndex; }
     }
 }

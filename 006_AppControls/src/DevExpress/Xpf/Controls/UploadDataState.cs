@@ -7,6 +7,8 @@ namespace DevExpress.Xpf.Controls
     {
         Normal,
         Uploading,
-        Uploaded
+        Uploaded,
+        // the screens' names for Uploaded
+        Finished = Uploaded, FinishedSuccessfully = Uploaded, UploadingSucceeded = Uploaded, Success = Uploaded
     }
 }
