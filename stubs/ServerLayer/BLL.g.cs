@@ -577,7 +577,7 @@ namespace BLL
     public class bllAccountOpeningLetter
     {
         public bllAccountOpeningLetter(Model.modUser CurrentUserObj) { }
-        public object GetClientListTable(System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientListTable(System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getDocument() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1616,7 +1616,7 @@ namespace BLL
     public class bllCorporateCtctlDealer
     {
         public bllCorporateCtctlDealer(Model.modUser CurrentUserObj) { }
-        public object GetBranchDealerCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetBranchDealerCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetCorporateCTCLDealer(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetCorporateCTCLDealer(string CTCLGroupCode, string CTCLDealerCode, string CTCLCurrDealerCode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1710,7 +1710,7 @@ namespace BLL
     {
         public bllDebarredEntity(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDebarredAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public object GetDebarredDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDebarredDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateDebarredEntity(DebarredEntityParam vDebarredEntity, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2289,7 +2289,7 @@ namespace BLL
         public Model.clsZipFile getBlockOmgeoCl(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, ref string tcBlockOmgeo, ref Model.clsZipFile vFileDetail, int tnBlockfile, int tnMenuUniqueID, string tcCashsettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBse6a7afile(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, string tcOddlotbooktypecode, int tnOddlotsettlement, string tcResponsefile, out string tcBSE6a7afile, out Model.clsZipFile vFileDetail, bool IsZoomCall, string[] tcZoomMenuDetails, string tcT1booktypecode, int tnT1Settlement, string tcOddlotT1booktypecode, int tnT1OddlotSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBulkbrokeragedet(string tcXmlfilename, double tnBrokerage, string tcBroktype, string tcOptionname, string tcBrokcode, System.DateTime tdTransactiondate, bool tlProductchange, int tnProductcode, bool tlCashSegment, bool tlClientcodechange, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public object getCheckrole(string tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<string> getCheckrole(string tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlist() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public int GetContractCancel(System.Collections.Generic.List<Model.Institutionalsumm> mcontractCancelled, int tnZoomMenuUniqueID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getCumuClienttraddet(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstmark, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2471,7 +2471,7 @@ namespace BLL
     {
         public bllMakerChecker(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile PaymentCheckerMaker(System.DateTime tdEffectiveDate, System.DateTime tdLastDate, int IncludeFO, int ThisrPartyCheque, string OptioName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string PaymentCheckerMakerDelete(object p0) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string PaymentCheckerMakerDelete(string[] p0) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string PaymentMakerCheckerSave(string FileName, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3367,7 +3367,7 @@ namespace BLL
         public Model.clsZipFile getSpanPickup(string tcChargeCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ModifySpanData(System.Collections.Generic.List<Model.SpanPickup> _lstSpanData, string UserOperation, string oldChargCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SpanPickupData(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SpanPickupExcel(object p0, bool p1, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SpanPickupExcel(System.Nullable<int> p0, bool p1, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSpanShortfallMasterDetails

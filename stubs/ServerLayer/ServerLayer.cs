@@ -1,5 +1,5 @@
 // Stand-in, not the server: the two-tier server layer's shared message and the static helpers the clients
-// call without a contract operation beside them (BLL.Compressor). The server's business layer is not part
+// call without a contract operation beside them (BLL.Compressor, Database.bllDatabase). The server's business layer is not part
 // of this repository and is not rebuilt; every member throws NotSupportedException.
 namespace BLL
 {
@@ -14,5 +14,13 @@ namespace BLL
         public static byte[] getUncompressByteArray(byte[] bytes) { throw new System.NotSupportedException(StandIn.Message); }
         public static byte[] getUncompressByteArray(byte[] bytes, string Password) { throw new System.NotSupportedException(StandIn.Message); }
         public static string createZip(string ZipName, params string[] FileNames) { throw new System.NotSupportedException(StandIn.Message); }
+    }
+}
+
+namespace Database
+{
+    public static class bllDatabase
+    {
+        public static bool isLocalMachine { get { throw new System.NotSupportedException(BLL.StandIn.Message); } }
     }
 }

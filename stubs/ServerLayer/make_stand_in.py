@@ -155,6 +155,13 @@ def arg_type(e, folder, path, pos):
     if mm: return mm.group(1)
     if re.fullmatch(r'[\w.@]+', e0):
         return declared_type(e0.split('.')[-1].lstrip('@'), folder, path, pos)
+    mm = re.fullmatch(r'default\((.+)\)', e0)
+    if mm: return mm.group(1)
+    mm = re.fullmatch(r'([\w.@]+)\.ToArray\(\)', e0)
+    if mm:
+        t = declared_type(mm.group(1).split('.')[-1].lstrip('@'), folder, path, pos)
+        m2 = t and re.fullmatch(r'(?:[\w.]*\.)?(?:List|IEnumerable|ObservableCollection)<(.+)>', t)
+        if m2: return m2.group(1) + '[]'
     mm = re.fullmatch(r'new\s+([\w.<>, \[\]]+?)\s*[({].*', e0, re.S)
     if mm: return mm.group(1)
     return None
@@ -219,7 +226,7 @@ def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, 
             types = [p.type for p in op.params]; names = [p.name for p in op.params]
     else:
         allops = contracts[folder].get(method) or [o for f in contracts for o in contracts[f].get(method, [])]
-        mm = re.search(r'([\w.]+)\s*=\s*$', b[max(0, lhs_pos - 200):lhs_pos])
+        mm = re.search(r'([\w.]+)\s*=\s*\(?\s*$', b[max(0, lhs_pos - 200):lhs_pos])
         t = mm and declared_type(mm.group(1).split('.')[-1], folder, path, call_start)
         if t: ret = t
         elif allops: ret = allops[0].ret
@@ -243,10 +250,12 @@ def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, 
             types[i] = 'object'
     if ret is None:
         ret = 'object'
-        mm = re.search(r'([\w.]+)\s*=\s*$', b[max(0, lhs_pos - 200):lhs_pos])
+        mm = re.search(r'([\w.]+)\s*=\s*\(?\s*$', b[max(0, lhs_pos - 200):lhs_pos])
         if mm:
             t = declared_type(mm.group(1).split('.')[-1], folder, path, call_start)
             if t: ret = t
+        elif re.search(r'new\s+(?:System\.Collections\.Generic\.)?List<([\w.]+)>\s*\(\s*$', b[max(0, lhs_pos - 200):lhs_pos]):
+            ret = 'List<' + re.search(r'List<([\w.]+)>\s*\(\s*$', b[max(0, lhs_pos - 200):lhs_pos]).group(1) + '>'
         elif re.search(r'[;{}]\s*$', b[max(0, lhs_pos - 200):lhs_pos]):
             ret = 'void'
         else:

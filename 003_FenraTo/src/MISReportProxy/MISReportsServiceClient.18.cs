@@ -67,7 +67,7 @@ namespace FenraTo.MISReportProxy {
                         // The local call takes one more leading argument than the service call,
                         // passed here as an empty string. The other arguments keep the same order
                         // as the channel call.
-                        c.mResult = new FenraTo.BLL.BLLClientLedger(asky.CurrentUserObj).InsertClientTransfer("", fileName, tcExchange, tcSettlement, tdTransactionDate, tnUniqueMenuID);
+                        c.mResult = new BLL.BLLClientLedger(asky.CurrentUserObj).InsertClientTransfer("", fileName, tcExchange, tcSettlement, tdTransactionDate, tnUniqueMenuID);
                     }
                     else {
                         // A new channel is made for every run, so this worker depends on no
@@ -161,7 +161,7 @@ namespace FenraTo.MISReportProxy {
                         // The parameter order must match the channel call below exactly. All six
                         // values are doubles, so a swapped pair still compiles but silently
                         // changes the report.
-                        c.mResult = new FenraTo.BLL.BLLFranchiseeMISRpt(aslc.CurrentUserObj).Fambrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
+                        c.mResult = new BLL.BLLFranchiseeMISRpt(aslc.CurrentUserObj).Fambrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -226,7 +226,7 @@ namespace FenraTo.MISReportProxy {
                     if (aslg.TwoTier) {
                         // The local and remote calls take identical arguments, and the dates are
                         // forwarded as given without any range check.
-                        c.mResult = new FenraTo.BLL.BLLFranchiseeMISRpt(aslg.CurrentUserObj).Robrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                        c.mResult = new BLL.BLLFranchiseeMISRpt(aslg.CurrentUserObj).Robrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -275,7 +275,7 @@ namespace FenraTo.MISReportProxy {
                     if (aslk.TwoTier) {
                         // Here the local path calls getMasterDetails while the service path calls
                         // getMisMasterDetails. Both are expected to return the same model.
-                        c.mResult = new FenraTo.BLL.BLLFranchiseeMISRpt(aslk.CurrentUserObj).getMasterDetails();
+                        c.mResult = new BLL.BLLFranchiseeMISRpt(aslk.CurrentUserObj).getMasterDetails();
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -330,7 +330,7 @@ namespace FenraTo.MISReportProxy {
                     if (aslo.TwoTier) {
                         // Locally this calls ExecuteGetLayout, while remotely the operation is
                         // GetLayoutGrid.
-                        c.mResult = new FenraTo.BLL.bllLDClassLibrary(aslo.CurrentUserObj).ExecuteGetLayout(reportCode, reportName, cSoftwaretype);
+                        c.mResult = new BLL.bllLDClassLibrary(aslo.CurrentUserObj).ExecuteGetLayout(reportCode, reportName, cSoftwaretype);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -383,7 +383,7 @@ namespace FenraTo.MISReportProxy {
                 c.mResult = null;
                 try {
                     if (asls.TwoTier) {
-                        c.mResult = new FenraTo.BLL.bllLDClassLibrary(asls.CurrentUserObj).GetLayoutStream(reportCode, reportName, cSoftwaretype);
+                        c.mResult = new BLL.bllLDClassLibrary(asls.CurrentUserObj).GetLayoutStream(reportCode, reportName, cSoftwaretype);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -437,7 +437,7 @@ namespace FenraTo.MISReportProxy {
                     if (aslw.TwoTier) {
                         // The local method name is spelled differently from the service operation.
                         // Both lead to the same save.
-                        c.mResult = new FenraTo.BLL.bllLDClassLibrary(aslw.CurrentUserObj).SaveLaoyoutGrid(fileName);
+                        c.mResult = new BLL.bllLDClassLibrary(aslw.CurrentUserObj).SaveLaoyoutGrid(fileName);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -486,7 +486,7 @@ namespace FenraTo.MISReportProxy {
                 c.mResult = null;
                 try {
                     if (asma.TwoTier) {
-                        c.mResult = new FenraTo.BLL.bllLDClassLibrary(asma.CurrentUserObj).DeleteLayout(fileName);
+                        c.mResult = new BLL.bllLDClassLibrary(asma.CurrentUserObj).DeleteLayout(fileName);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -547,7 +547,7 @@ namespace FenraTo.MISReportProxy {
                     if (asme.TwoTier) {
                         // Locally this is getCtclMaster; remotely it is CTCLTerminalBrok. The
                         // argument lists match.
-                        c.mResult = new FenraTo.BLL.BLLCTCLTerminalBrok(asme.CurrentUserObj).getCtclMaster(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                        c.mResult = new BLL.BLLCTCLTerminalBrok(asme.CurrentUserObj).getCtclMaster(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -600,7 +600,7 @@ namespace FenraTo.MISReportProxy {
                     if (asmi.TwoTier) {
                         // The order of the two filters matters: both are strings, so swapping them
                         // still compiles but changes the lookup.
-                        c.mResult = new FenraTo.BLL.BLLCTCLTerminalBrok(asmi.CurrentUserObj).getMasterDetails(lcProductFirmFilter, lcBranchFirmFilter);
+                        c.mResult = new BLL.BLLCTCLTerminalBrok(asmi.CurrentUserObj).getMasterDetails(lcProductFirmFilter, lcBranchFirmFilter);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -659,7 +659,7 @@ namespace FenraTo.MISReportProxy {
                 c.mResult = null;
                 try {
                     if (asmm.TwoTier) {
-                        c.mResult = new FenraTo.BLL.BLLFranchiseeMISRpt(asmm.CurrentUserObj).Familycrossmonth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                        c.mResult = new BLL.BLLFranchiseeMISRpt(asmm.CurrentUserObj).Familycrossmonth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -712,7 +712,7 @@ namespace FenraTo.MISReportProxy {
                 c.mResult = null;
                 try {
                     if (asmq.TwoTier) {
-                        c.mResult = new FenraTo.BLL.BLLDalvezoInterface(asmq.CurrentUserObj).DalvezoInterface(tcFirmNumber, tdStartDate, tdEndDate);
+                        c.mResult = new BLL.BLLDalvezoInterface(asmq.CurrentUserObj).DalvezoInterface(tcFirmNumber, tdStartDate, tdEndDate);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -765,7 +765,7 @@ namespace FenraTo.MISReportProxy {
                 c.mResult = null;
                 try {
                     if (asmu.TwoTier) {
-                        c.mResult = new FenraTo.BLL.BLLDalvezoInterface(asmu.CurrentUserObj).ExportDalvezoInterface(tcFirmNumber, tdStartDate, tdEndDate);
+                        c.mResult = new BLL.BLLDalvezoInterface(asmu.CurrentUserObj).ExportDalvezoInterface(tcFirmNumber, tdStartDate, tdEndDate);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -816,7 +816,7 @@ namespace FenraTo.MISReportProxy {
                 c.mResult = null;
                 try {
                     if (asmy.TwoTier) {
-                        c.mResult = new FenraTo.BLL.BLLSettlementDetails(asmy.CurrentUserObj).GetDataCategory();
+                        c.mResult = new BLL.BLLSettlementDetails(asmy.CurrentUserObj).GetDataCategory();
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -867,7 +867,7 @@ namespace FenraTo.MISReportProxy {
                     if (asnc.TwoTier) {
                         // The local method name differs from the service operation DownloadZip.
                         // Both take only the file name.
-                        c.mResult = new FenraTo.BLL.bllLDClassLibrary(asnc.CurrentUserObj).DownloadFileBll(FileName);
+                        c.mResult = new BLL.bllLDClassLibrary(asnc.CurrentUserObj).DownloadFileBll(FileName);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -938,7 +938,7 @@ namespace FenraTo.MISReportProxy {
                     if (asng.TwoTier) {
                         // This must stay in step with the channel call below, because a reordered
                         // double still compiles.
-                        c.mResult = new FenraTo.BLL.BLLFranchiseeMISRpt(asng.CurrentUserObj).Fambreakupbrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
+                        c.mResult = new BLL.BLLFranchiseeMISRpt(asng.CurrentUserObj).Fambreakupbrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -997,7 +997,7 @@ namespace FenraTo.MISReportProxy {
                 c.mResult = null;
                 try {
                     if (asnk.TwoTier) {
-                        c.mResult = new FenraTo.BLL.BLLIntroducerMISRpt(asnk.CurrentUserObj).Introbrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                        c.mResult = new BLL.BLLIntroducerMISRpt(asnk.CurrentUserObj).Introbrokmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -1068,7 +1068,7 @@ namespace FenraTo.MISReportProxy {
                     if (asno.TwoTier) {
                         // All six doubles are positional, so their order here and in the channel
                         // call must match.
-                        c.mResult = new FenraTo.BLL.BLLIntroducerMISRpt(asno.CurrentUserObj).Introbrokcompmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
+                        c.mResult = new BLL.BLLIntroducerMISRpt(asno.CurrentUserObj).Introbrokcompmth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnFirstbrok, tnSecondbrok, tnThirdbrok, tnFourthbrok, tnFifthbrok, tnSixthbrok);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();
@@ -1127,7 +1127,7 @@ namespace FenraTo.MISReportProxy {
                 c.mResult = null;
                 try {
                     if (asns.TwoTier) {
-                        c.mResult = new FenraTo.BLL.BLLIntroducerMISRpt(asns.CurrentUserObj).Introcrossmonth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
+                        c.mResult = new BLL.BLLIntroducerMISRpt(asns.CurrentUserObj).Introcrossmonth(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tnInclstkprice);
                     }
                     else {
                         FenraTo.MISReportProxy.MISReportsService channel = FenraTo.ServiceFactory.CreateMISReportsClient();

@@ -2,6 +2,8 @@ namespace FenraTo.MasterProxy {
     using System;
 
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
+        private System.Action DelMethod;
+
         
         /// <summary>
         /// Runs the audit query against the business layer or the remote service and raises

@@ -1,15 +1,6 @@
 namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
 
-        private sealed partial class GetMVMDosFileState {
-            internal sealed partial class Completion {
-                public void RaiseCompleted() {
-                    if (apbn.client.getMVMDosFileCompleted != null) apbn.client.getMVMDosFileCompleted.Invoke(apbn.client, new getMVMDosFileCompletedEventArgs(new object[] {
-                        mResult}, _Exception, false, apbn.userState));
-                }
-            }
-        }
-
         /// <summary>
         /// Holds the arguments of one getSecurityName call until Run executes it; client and
         /// userState must be set before Run, because Run and RaiseCompleted read them without a

@@ -555,7 +555,7 @@ namespace FenraTo.MasterProxy {
                             // The XML path is built from the zip name, e.g. "report.zip" becomes
                             // "report.xml" under the download path. Replace swaps every ".zip" in
                             // the name, not only the extension.
-                            using (System.Xml.XmlReader xmlReader = System.Xml.XmlReader.Create(BLL.bllBase.getDownloadPath() + mResult.ZipName.Replace(".zip", ".xml"), xmlSettings)) {
+                            using (System.Xml.XmlReader xmlReader = System.Xml.XmlReader.Create(bllBase.getDownloadPath() + mResult.ZipName.Replace(".zip", ".xml"), xmlSettings)) {
                                 dt.ReadXml(xmlReader);
                             }
                         }
