@@ -8,14 +8,14 @@ namespace FenraTo.ImportProxy
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public class ImportServiceClient : System.ServiceModel.ClientBase<ImportService>, ImportService
     {
-        Boolean TwoTier = (Application.Current as TalteTra.App).TwoTier;
+        Boolean TwoTier = (Application.Current as FenraTo.App).TwoTier;
         Model.modUser CurrentUserObj = new Model.modUser()
         {
-            UserName = (Application.Current as TalteTra.App).gcUserid,
-            DataString = (Application.Current as TalteTra.App).gcDataString,
-            Password = (Application.Current as TalteTra.App).gcUserPass,
-            FirmNumber = (Application.Current as TalteTra.App).gcFirmnumber,
-            FinancialYear = (Application.Current as TalteTra.App).gcFinancialYear,
+            UserName = (Application.Current as FenraTo.App).gcUserid,
+            DataString = (Application.Current as FenraTo.App).gcDataString,
+            Password = (Application.Current as FenraTo.App).gcUserPass,
+            FirmNumber = (Application.Current as FenraTo.App).gcFirmnumber,
+            FinancialYear = (Application.Current as FenraTo.App).gcFinancialYear,
             CINNumber = CurrentCompany.CiNumber,
             BranchID = CurrentCompany.BranchId,
             CompanyAddress1 = CurrentCompany.address1,

@@ -15,14 +15,10 @@ namespace FenraTo.MainReportProxy
         public event EventHandler<SetPaymentBatchReInitilizaionCompletedEventArgs> SetPaymentBatchReInitilizaionCompleted;
 
         /// <summary>
-        /// Backed by abzc. Keep the pairing of each event with its own field unique, or one
+        /// Backed by ExportExcBankAccBalCompleted. Keep the pairing of each event with its own field unique, or one
         /// completion would reach another event's handlers.
         /// </summary>
-        public event EventHandler<ExportExcBankAccBalCompletedEventArgs> ExportExcBankAccBalCompleted
-        {
-            add { abzc += value; }
-            remove { abzc -= value; }
-        }
+        public event EventHandler<ExportExcBankAccBalCompletedEventArgs> ExportExcBankAccBalCompleted;
 
         /// <summary>
         /// Backed by abzd.

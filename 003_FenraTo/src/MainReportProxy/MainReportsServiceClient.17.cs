@@ -75,18 +75,6 @@ namespace FenraTo.MainReportProxy {
               Channel.Chequedetails(tcStartchequeno, tcEndchequeno, tcExportcriteria, tdStartdate, tdEnddate, tnStartPhysicalno, tcCashbankcode, tcRtgsExportFormat, tcAcceptedmode, _PaymentDetailsSC, tnchqprintforreversal)));
         }
         
-        public void getImportPinDtlsAsync(string tcFilename, string tcOptionName, string lcmainfilename, object userState = null) {
-            Task.Factory.StartNew(new Action(() =>
-              Channel.getImportPinDtls(tcFilename, tcOptionName, lcmainfilename)));
-        }
         
-        /// <summary>
-        /// tnDatasessionid is forwarded as given. The task runs later, so the value used is the one
-        /// captured at call time, not any value that changes afterwards.
-        /// </summary>
-        public void AutoholdsettlementinstructionAsync(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreArstatus, System.DateTime tdExecutiondate, string tcDepository, int tnAcrossExchange, int tnIgnoreauction, object userState = null) {
-            Task.Factory.StartNew(new Action(() =>
-              Channel.Autoholdsettlementinstruction(tnDatasessionid, tdStartdate, tdEnddate, tnIgnoreArstatus, tdExecutiondate, tcDepository, tnAcrossExchange, tnIgnoreauction)));
-        }
     }
 }

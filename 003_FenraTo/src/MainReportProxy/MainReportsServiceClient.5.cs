@@ -27,28 +27,7 @@ namespace FenraTo.MainReportProxy {
         /// <summary>
         /// Occurs when the getMultiTrialDosFile operation completes.
         /// </summary>
-        public event System.EventHandler<getMultiTrialDosFileCompletedEventArgs> getMultiTrialDosFileCompleted {
-            // Within a single thread, handlers run in the order they were added, because Combine
-            // appends the new handler to the end of the invocation list.
-            add {
-                System.EventHandler<getMultiTrialDosFileCompletedEventArgs> inst = this.absf;
-                System.EventHandler<getMultiTrialDosFileCompletedEventArgs> newInst;
-                do {
-                    newInst = inst;
-                    System.EventHandler<getMultiTrialDosFileCompletedEventArgs> composed = ((System.EventHandler<getMultiTrialDosFileCompletedEventArgs>)(System.Delegate.Combine(newInst, value)));
-                    inst = System.Threading.Interlocked.CompareExchange(ref this.absf, composed, newInst);
-                } while ((inst != newInst));
-            }
-            remove {
-                System.EventHandler<getMultiTrialDosFileCompletedEventArgs> inst = this.absf;
-                System.EventHandler<getMultiTrialDosFileCompletedEventArgs> newInst;
-                do {
-                    newInst = inst;
-                    System.EventHandler<getMultiTrialDosFileCompletedEventArgs> composed = ((System.EventHandler<getMultiTrialDosFileCompletedEventArgs>)(System.Delegate.Remove(newInst, value)));
-                    inst = System.Threading.Interlocked.CompareExchange(ref this.absf, composed, newInst);
-                } while ((inst != newInst));
-            }
-        }
+        public event System.EventHandler<getMultiTrialDosFileCompletedEventArgs> getMultiTrialDosFileCompleted;
         
         /// <summary>
         /// Occurs when the getCurForthDosFile operation completes.

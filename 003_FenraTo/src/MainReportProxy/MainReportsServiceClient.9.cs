@@ -8,47 +8,23 @@ namespace FenraTo.MainReportProxy {
         /// was never added leaves the field unchanged, and once the last handler is removed the
         /// field is null again.
         /// </summary>
-        public event System.EventHandler<getImportedPOAStkCompletedEventArgs> getImportedPOAStkCompleted {
-            // A plain += on the field is not atomic, so two threads subscribing at the same moment
-            // can lose one of the handlers. Subscribe from a single thread, such as the WPF UI
-            // thread.
-            add { abvo += value; }
-            remove { abvo -= value; }
-        }
+        public event System.EventHandler<getImportedPOAStkCompletedEventArgs> getImportedPOAStkCompleted;
         /// <summary>
         /// All the events below follow the same add/remove pattern, each over its own field. When
         /// adding a new event, give it a field of its own, because sharing a field would merge the
         /// handler lists of two reports.
         /// </summary>
-        public event System.EventHandler<getDematRequestRegisterCompletedEventArgs> getDematRequestRegisterCompleted {
-            add { abvp += value; }
-            remove { abvp -= value; }
-        }
-        public event System.EventHandler<getDosPledgeRegisterCompletedEventArgs> getDosPledgeRegisterCompleted {
-            add { abvq += value; }
-            remove { abvq -= value; }
-        }
-        public event System.EventHandler<getDosNBFCRegisterCompletedEventArgs> getDosNBFCRegisterCompleted {
-            add { abvr += value; }
-            remove { abvr -= value; }
-        }
-        public event System.EventHandler<getDosNotionalRegisterCompletedEventArgs> getDosNotionalRegisterCompleted {
-            add { abvs += value; }
-            remove { abvs -= value; }
-        }
+        public event System.EventHandler<getDematRequestRegisterCompletedEventArgs> getDematRequestRegisterCompleted;
+        public event System.EventHandler<getDosPledgeRegisterCompletedEventArgs> getDosPledgeRegisterCompleted;
+        public event System.EventHandler<getDosNBFCRegisterCompletedEventArgs> getDosNBFCRegisterCompleted;
+        public event System.EventHandler<getDosNotionalRegisterCompletedEventArgs> getDosNotionalRegisterCompleted;
         /// <summary>
         /// SaveDematReqRegisterCompleted sits among the read events but uses the same pattern.
         /// Handlers for it receive the save's completion through
         /// SaveDematReqRegisterCompletedEventArgs.
         /// </summary>
-        public event System.EventHandler<SaveDematReqRegisterCompletedEventArgs> SaveDematReqRegisterCompleted {
-            add { abvt += value; }
-            remove { abvt -= value; }
-        }
-        public event System.EventHandler<getScheduleCompletedEventArgs> getScheduleCompleted {
-            add { abvu += value; }
-            remove { abvu -= value; }
-        }
+        public event System.EventHandler<SaveDematReqRegisterCompletedEventArgs> SaveDematReqRegisterCompleted;
+        public event System.EventHandler<getScheduleCompletedEventArgs> getScheduleCompleted;
         public event System.EventHandler<getBalanceSheetCompletedEventArgs> getBalanceSheetCompleted;
         public event System.EventHandler<getProfitlossCompletedEventArgs> getProfitlossCompleted;
         public event System.EventHandler<getSttClientSearchCompletedEventArgs> getSttClientSearchCompleted;

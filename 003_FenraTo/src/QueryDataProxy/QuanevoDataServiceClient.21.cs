@@ -22,7 +22,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getPortfolioDosFile(out OutputType, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tcBackend, tcMainstring, tcSubstring, tcClientfilter, tnMarkethistory, tdMarketdate, tcFirmfilter, tnFileType, tncopies, tcfilename, tcOptionType, tcCriteria);
                     }
                 }
@@ -53,7 +53,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getExchProductDetails(tdTransactiondate);
                     }
                 }
@@ -87,7 +87,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getIntialMarginGrid(tcInitialMarginParam);
                     }
                 }
@@ -121,7 +121,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getIntialMarginClientlist(_Angleselection, _Ordercriteria, _Fostring, _StartClientCode, _EndClientCode, _StartClientName, _EndClientName,_ClientFilter);
                     }
                 }
@@ -156,7 +156,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getDosInitialmargin(out OutputType, tcInitialMarginParam, tcfilename, tncopies, tnFileType, OptionTyp);
                     }
                 }
@@ -187,7 +187,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getStockLimitVioDosFile(tcfirmnumber, tdPOAdate, tnIgnorefirm, tcNBFCfirmnumber, txtfilename, tnCopies, tcTelnofen, tnAscenorder, tcOrderwise, tnTurnover, tcOutputType, tcPoadate);
                     }
                 }
@@ -218,7 +218,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getStockLimitViolation(tcfirmnumber, tdPOAdate, tnIgnorefirm, tcNBFCfirmnumber, tnAscendingorder, tcOrderwise);
                     }
                 }
@@ -249,7 +249,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getStocklimitMaster(out RoleButton);
                     }
                 }
@@ -280,7 +280,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.GetExchanges();
                     }
                 }
@@ -311,7 +311,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getSavedSettlements();
                     }
                 }
@@ -342,7 +342,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getSelectionDetails(out RoleButton);
                     }
                 }
@@ -374,7 +374,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getSettlementmaster(out nCommodity, tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate);
                     }
                 }
@@ -405,7 +405,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getJVDetails(_FilterCriteria);
                     }
                 }
@@ -436,7 +436,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getClientInfo(_Filter, _AngleSelection);
                     }
                 }
@@ -467,7 +467,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.getBillPrefix(_MainFilter, _SubFilter, _AngleSelection);
                     }
                 }
@@ -498,7 +498,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.ExecuteProcedures(objBillDataGenerationEntity);
                     }
                 }
@@ -528,7 +528,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objQryporxy.Execute_ContractNumber(objBillDataGenerationEntity);
                     }
                 }
@@ -559,7 +559,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.ValidateBillDataGeneration(_objBillDataGenerationEntity);
                     }
                 }
@@ -590,7 +590,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.GlobalBillDataGeneration(_objBillDataGenerationEntity);
                     }
                 }
@@ -621,7 +621,7 @@ namespace FenraTo.QueryDataProxy {
                     }
                     else
                     {
-                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.QueryDataProxy.ServiceFactory.CreateQuanevoDataClient();
+                        FenraTo.QueryDataProxy.QuanevoDataServiceClient objQryporxy = FenraTo.ServiceFactory.CreateQuanevoDataClient();
                         objClientInfoResult = objQryporxy.CreateXMLfile(objByte);
                     }
                 }

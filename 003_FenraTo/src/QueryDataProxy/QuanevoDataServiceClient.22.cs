@@ -1,812 +1,418 @@
 namespace FenraTo.QueryDataProxy {
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
 
-        /// <summary>
-        /// Holds one GetDosClientControl request. It copies every argument into fields so Run can
-        /// execute later, off the caller's stack.
-        /// </summary>
-        private sealed class GetDosClientControlWorker {
-            public QuanevoDataServiceClient Client;
-            public System.DateTime tdStartdate;
-            public System.DateTime tdEnddate;
-            public int tnAngleselection;
-            public int tnDatasessionid;
-            public string tcBackend;
-            public string tcDbfalias;
-            public string tcMainstring;
-            public string tcSubstring;
-            public int tnIgnorefirmnumber;
-            public int tnIgnoresubbroker;
-            public System.DateTime tdSpandate;
-            public int tnApplycredit;
-            public int tnIncludebenbalance;
-            public System.DateTime tdPoadate;
-            public string tcFirmfilter;
-            public int tnEntireZone;
-            public string tcZoneFilter;
-            public int tnEntireRegion;
-            public string tcRegionfilter;
-            public int tnEntirebranch;
-            public string tcBranchfilter;
-            public string tcFirstExch;
-            public string tcSecondExch;
-            public string tcThirdExch;
-            public string tcFourthExch;
-            public string tnOrderBy;
-            public int tnAscending;
-            public string tcFilterBy;
-            public string tcfilename;
-            public int tncopies;
-            public int tnFileType;
-            public string tcFirmname;
-            public string tcFamilyfilter;
-            public string tcSubgroupfilter;
-            public string tcTeamleaderfilter;
-            public string tcIntroducerfilter;
-            public string tcRelmanagerfilter;
-            public string tcDealerfilter;
-            public System.DateTime tdMarketdate;
-            public int tnUptodate;
-            public string PreFinancialYear;
-            public int tnApprovedscrips;
-            /// <summary>
-            /// Passed back unchanged in the completed event so the caller can match the callback to
-            /// its request.
-            /// </summary>
-            public object userState;
 
-            public void Run() {
+        public void GetDosClientControlAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorefirmnumber, int tnIgnoresubbroker, System.DateTime tdSpandate, int tnApplycredit, int tnIncludebenbalance, System.DateTime tdPoadate, string tcFirmfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirstExch, string tcSecondExch, string tcThirdExch, string tcFourthExch, string tnOrderBy, int tnAscending, string tcFilterBy, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcFamilyfilter, string tcSubgroupfilter, string tcTeamleaderfilter, string tcIntroducerfilter, string tcRelmanagerfilter, string tcDealerfilter, System.DateTime tdMarketdate, int tnUptodate, string PreFinancialYear, int tnApprovedscrips, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
                 QuanevoDataServiceClient client;
-                GetDosClientControlWorker.Outcome outcome = new GetDosClientControlWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 // Starting the output string as empty means the event never carries null for it
                 // when the call throws before assigning it.
-                outcome.p_OutputType = string.Empty;
                 try {
-                    if (this.Client.TwoTier) {
+                    if (this.TwoTier) {
                         // In two-tier mode the business layer runs in-process with the current
                         // user object, and the output type comes back through a ref parameter in
                         // the middle of the argument list.
-                        outcome.mResult = new BLL.bllClientControl(this.Client.CurrentUserObj).GetDosClientControl(tdStartdate, tdEnddate, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorefirmnumber, tnIgnoresubbroker, tdSpandate, tnApplycredit, tnIncludebenbalance, tdPoadate, tcFirmfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirstExch, tcSecondExch, tcThirdExch, tcFourthExch, tnOrderBy, tnAscending, tcFilterBy, tcfilename, tncopies, tnFileType, tcFirmname, tcFamilyfilter, tcSubgroupfilter, tcTeamleaderfilter, tcIntroducerfilter, tcRelmanagerfilter, tcDealerfilter, tdMarketdate, tnUptodate, PreFinancialYear, ref outcome.p_OutputType, tnApprovedscrips);
+                        mResult = new BLL.bllClientControl(this.CurrentUserObj).GetDosClientControl(tdStartdate, tdEnddate, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorefirmnumber, tnIgnoresubbroker, tdSpandate, tnApplycredit, tnIncludebenbalance, tdPoadate, tcFirmfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirstExch, tcSecondExch, tcThirdExch, tcFourthExch, tnOrderBy, tnAscending, tcFilterBy, tcfilename, tncopies, tnFileType, tcFirmname, tcFamilyfilter, tcSubgroupfilter, tcTeamleaderfilter, tcIntroducerfilter, tcRelmanagerfilter, tcDealerfilter, tdMarketdate, tnUptodate, PreFinancialYear, ref p_OutputType, tnApprovedscrips);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         // The remote contract returns the same output as an out parameter placed
                         // first. Both argument lists must stay in the same order as the fields
                         // above, or values shift silently between positions.
-                        outcome.mResult = client.GetDosClientControl(out outcome.p_OutputType, tdStartdate, tdEnddate, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorefirmnumber, tnIgnoresubbroker, tdSpandate, tnApplycredit, tnIncludebenbalance, tdPoadate, tcFirmfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirstExch, tcSecondExch, tcThirdExch, tcFourthExch, tnOrderBy, tnAscending, tcFilterBy, tcfilename, tncopies, tnFileType, tcFirmname, tcFamilyfilter, tcSubgroupfilter, tcTeamleaderfilter, tcIntroducerfilter, tcRelmanagerfilter, tcDealerfilter, tdMarketdate, tnUptodate, PreFinancialYear, tnApprovedscrips);
+                        mResult = client.GetDosClientControl(out p_OutputType, tdStartdate, tdEnddate, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorefirmnumber, tnIgnoresubbroker, tdSpandate, tnApplycredit, tnIncludebenbalance, tdPoadate, tcFirmfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFirstExch, tcSecondExch, tcThirdExch, tcFourthExch, tnOrderBy, tnAscending, tcFilterBy, tcfilename, tncopies, tnFileType, tcFirmname, tcFamilyfilter, tcSubgroupfilter, tcTeamleaderfilter, tcIntroducerfilter, tcRelmanagerfilter, tcDealerfilter, tdMarketdate, tnUptodate, PreFinancialYear, tnApprovedscrips);
                     }
                 } catch (System.Exception ex) {
                     // Failures are captured rather than rethrown, so they never escape the
                     // background thread. They reach the caller only through the completed event's
                     // Error property, so handlers must check Error before reading the result.
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
                 // Completion is marshalled onto the WPF UI thread, so handlers may touch controls
                 // directly. This needs Application.Current to be non-null when Run finishes; the
                 // same posting pattern is repeated in every worker below.
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            /// <summary>
-            /// Carries the result, the output type and any exception from the worker thread to the
-            /// UI-thread callback. It keeps the worker so it can reach the client's event and the
-            /// userState.
-            /// </summary>
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetDosClientControlWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-                public string p_OutputType;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.GetDosClientControlCompleted != null)) {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.GetDosClientControlCompleted != null)) {
                         // The object array order must match the indexes the event-args class
                         // reads: the zip result first, then the output type. The false argument
                         // marks the call as never cancelled.
-                        this.Worker.Client.GetDosClientControlCompleted(this.Worker.Client, new GetDosClientControlCompletedEventArgs(new object[] {
-                                    this.mResult,
-                                    this.p_OutputType}, this._Exception, false, this.Worker.userState));
+                        this.GetDosClientControlCompleted(this, new GetDosClientControlCompletedEventArgs(new object[] {
+                                    mResult,
+                                    p_OutputType}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Holds one client-list request. The local path uses the derivatives notional P&amp;L
-        /// business class.
-        /// </summary>
-        private sealed class GetClientListWorker {
-            public QuanevoDataServiceClient Client;
-            public int _Angleselection;
-            public string _Ordercriteria;
-            public string _Cashstring;
-            public string _Fostring;
-            public string tcStartclientcode;
-            public string tcEndclientcode;
-            public string tcStartclientname;
-            public string tcEndclientname;
-            public string tcClientfilter;
-            public int tnPrintbouncedContract;
-            public int tnOnlyFailure;
-            public int tnMergedContract;
-            public System.DateTime tdTransDate;
-            public object userState;
 
-            public void Run() {
+        public void getClientListAsync(int _Angleselection, string _Ordercriteria, string _Cashstring, string _Fostring, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, int tnPrintbouncedContract, int tnOnlyFailure, int tnMergedContract, System.DateTime tdTransDate, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string tcFileName = string.Empty;
                 QuanevoDataServiceClient client;
-                GetClientListWorker.Outcome outcome = new GetClientListWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 // Empty rather than null, so a failed call still reports a usable file name.
-                outcome.tcFileName = string.Empty;
                 try {
-                    if (this.Client.TwoTier) {
-                        outcome.mResult = new BLL.bllNotionalProfitLossDer(this.Client.CurrentUserObj).getClientList(_Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate, ref outcome.tcFileName);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj).getClientList(_Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate, ref tcFileName);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         // The file name is an out parameter placed first here, but a ref parameter
                         // placed last in the local call.
-                        outcome.mResult = client.getClientList(out outcome.tcFileName, _Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate);
+                        mResult = client.getClientList(out tcFileName, _Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetClientListWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-                public string tcFileName;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.getClientListCompleted != null)) {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.getClientListCompleted != null)) {
                         // The zip result goes at index 0 and the file name at index 1, matching
                         // what the event args read.
-                        this.Worker.Client.getClientListCompleted(this.Worker.Client, new getClientListCompletedEventArgs(new object[] {
-                                    this.mResult,
-                                    this.tcFileName}, this._Exception, false, this.Worker.userState));
+                        this.getClientListCompleted(this, new getClientListCompletedEventArgs(new object[] {
+                                    mResult,
+                                    tcFileName}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Takes the same inputs as the client-list worker but has no file-name output, so its
-        /// event carries only the zip result.
-        /// </summary>
-        private sealed class GetContConfPDFClientListWorker {
-            public QuanevoDataServiceClient Client;
-            public int _Angleselection;
-            public string _Ordercriteria;
-            public string _Cashstring;
-            public string _Fostring;
-            public string tcStartclientcode;
-            public string tcEndclientcode;
-            public string tcStartclientname;
-            public string tcEndclientname;
-            public string tcClientfilter;
-            public int tnPrintbouncedContract;
-            public int tnOnlyFailure;
-            public int tnMergedContract;
-            public System.DateTime tdTransDate;
-            public object userState;
 
-            public void Run() {
+        public void getContConfPDFClientListAsync(int _Angleselection, string _Ordercriteria, string _Cashstring, string _Fostring, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, int tnPrintbouncedContract, int tnOnlyFailure, int tnMergedContract, System.DateTime tdTransDate, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 QuanevoDataServiceClient client;
-                GetContConfPDFClientListWorker.Outcome outcome = new GetContConfPDFClientListWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) {
-                        outcome.mResult = new BLL.bllNotionalProfitLossDer(this.Client.CurrentUserObj).getContConfPDFClientList(_Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj).getContConfPDFClientList(_Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
-                        outcome.mResult = client.getContConfPDFClientList(_Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate);
+                        mResult = client.getContConfPDFClientList(_Angleselection, _Ordercriteria, _Cashstring, _Fostring, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcClientfilter, tnPrintbouncedContract, tnOnlyFailure, tnMergedContract, tdTransDate);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetContConfPDFClientListWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.getContConfPDFClientListCompleted != null)) {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.getContConfPDFClientListCompleted != null)) {
                         // This array has a single element because this operation returns nothing
                         // beyond the zip result.
-                        this.Worker.Client.getContConfPDFClientListCompleted(this.Worker.Client, new getContConfPDFClientListCompletedEventArgs(new object[] {
-                                    this.mResult}, this._Exception, false, this.Worker.userState));
+                        this.getContConfPDFClientListCompleted(this, new getContConfPDFClientListCompletedEventArgs(new object[] {
+                                    mResult}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Notional P&amp;L request. IsSMS is forwarded unchanged to both the local and the remote
-        /// path.
-        /// </summary>
-        private sealed class GetNotionalProfitLossWorker {
-            public QuanevoDataServiceClient Client;
-            public int tnAngleselection;
-            public string tcClientfilter;
-            public string tcScripfilter;
-            public string tcCashhavingfilter;
-            public string tcFohavingfilter;
-            public string tcCashTransactiontype;
-            public string tcFoTransactiontype;
-            public string tcCashsettlementfilter;
-            public string tcFosettlementfilter;
-            public bool tlIncludebf;
-            public bool tlOptionsatprevclose;
-            public bool IsSMS;
-            public object userState;
 
-            public void Run() {
+        public void getNotionalProfitLossAsync(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, bool tlIncludebf, bool tlOptionsatprevclose, bool IsSMS = false, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 QuanevoDataServiceClient client;
-                GetNotionalProfitLossWorker.Outcome outcome = new GetNotionalProfitLossWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) {
-                        outcome.mResult = new BLL.bllNotionalProfitLossDer(this.Client.CurrentUserObj).getNotionalProfitLoss(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tlIncludebf, tlOptionsatprevclose, IsSMS);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj).getNotionalProfitLoss(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tlIncludebf, tlOptionsatprevclose, IsSMS);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
-                        outcome.mResult = client.getNotionalProfitLoss(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tlIncludebf, tlOptionsatprevclose, IsSMS);
+                        mResult = client.getNotionalProfitLoss(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tlIncludebf, tlOptionsatprevclose, IsSMS);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetNotionalProfitLossWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.getNotionalProfitLossCompleted != null)) {
-                        this.Worker.Client.getNotionalProfitLossCompleted(this.Worker.Client, new getNotionalProfitLossCompletedEventArgs(new object[] {
-                                    this.mResult}, this._Exception, false, this.Worker.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.getNotionalProfitLossCompleted != null)) {
+                        this.getNotionalProfitLossCompleted(this, new getNotionalProfitLossCompletedEventArgs(new object[] {
+                                    mResult}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Notional P&amp;L file request. The filter criteria object is passed by reference on the
-        /// local path and serialized on the remote path.
-        /// </summary>
-        private sealed class GetNotionalProfitLossDosFileWorker {
-            public QuanevoDataServiceClient Client;
-            public string Clientcodes;
-            public Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria;
-            public object userState;
 
-            public void Run() {
+        public void getNotionalProfitLossDosFileAsync(string Clientcodes, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 QuanevoDataServiceClient client;
-                GetNotionalProfitLossDosFileWorker.Outcome outcome = new GetNotionalProfitLossDosFileWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) {
-                        outcome.mResult = new BLL.bllNotionalProfitLossDer(this.Client.CurrentUserObj).getNotionalProfitLossDosFile(Clientcodes, objNotionalPrfLossFilterCriteria);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj).getNotionalProfitLossDosFile(Clientcodes, objNotionalPrfLossFilterCriteria);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
-                        outcome.mResult = client.getNotionalProfitLossDosFile(Clientcodes, objNotionalPrfLossFilterCriteria);
+                        mResult = client.getNotionalProfitLossDosFile(Clientcodes, objNotionalPrfLossFilterCriteria);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetNotionalProfitLossDosFileWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.getNotionalProfitLossDosFileCompleted != null)) {
-                        this.Worker.Client.getNotionalProfitLossDosFileCompleted(this.Worker.Client, new getNotionalProfitLossDosFileCompletedEventArgs(new object[] {
-                                    this.mResult}, this._Exception, false, this.Worker.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.getNotionalProfitLossDosFileCompleted != null)) {
+                        this.getNotionalProfitLossDosFileCompleted(this, new getNotionalProfitLossDosFileCompletedEventArgs(new object[] {
+                                    mResult}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Fire-and-forget email send with no result value. Completion carries only the exception
-        /// and the userState.
-        /// </summary>
-        private sealed class SendEmailWorker {
-            public QuanevoDataServiceClient Client;
-            public Model.EmailParameter _EmailParam;
-            public object userState;
 
-            public void Run() {
+        public void SendEmailAsync(Model.EmailParameter _EmailParam, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
                 QuanevoDataServiceClient client;
-                SendEmailWorker.Outcome outcome = new SendEmailWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
                 try {
-                    if (this.Client.TwoTier) {
+                    if (this.TwoTier) {
                         // The local method name differs from the service operation name
                         // (SendEmailBll vs SendEmail). Both are called with the same parameter
                         // object.
-                        new BLL.bllSMS(this.Client.CurrentUserObj).SendEmailBll(_EmailParam);
+                        new BLL.bllSMS(this.CurrentUserObj).SendEmailBll(_EmailParam);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         client.SendEmail(_EmailParam);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.SendEmailWorker Worker;
-                public System.Exception _Exception;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.SendEmailCompleted != null)) {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.SendEmailCompleted != null)) {
                         // Plain AsyncCompletedEventArgs is used because there is no result to
                         // return.
-                        this.Worker.Client.SendEmailCompleted(this.Worker.Client, new System.ComponentModel.AsyncCompletedEventArgs(this._Exception, false, this.Worker.userState));
+                        this.SendEmailCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs(_Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Returns only a report name string, never a zip file.
-        /// </summary>
-        private sealed class GetNotionalReportNameWorker {
-            public QuanevoDataServiceClient Client;
-            public Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss;
-            public object userState;
 
-            public void Run() {
+        public void GetNotionalReportNameAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                string mResult = null;
                 QuanevoDataServiceClient client;
-                GetNotionalReportNameWorker.Outcome outcome = new GetNotionalReportNameWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) {
+                    if (this.TwoTier) {
                         // The local method name carries a Bll suffix; the remote operation is
                         // GetNotionalReportName.
-                        outcome.mResult = new BLL.bllNotionalProfitLossDer(this.Client.CurrentUserObj).GetNotionalReportNameBll(objNotionalProfitLoss);
+                        mResult = new BLL.bllNotionalProfitLossDer(this.CurrentUserObj).GetNotionalReportNameBll(objNotionalProfitLoss);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
-                        outcome.mResult = client.GetNotionalReportName(objNotionalProfitLoss);
+                        mResult = client.GetNotionalReportName(objNotionalProfitLoss);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetNotionalReportNameWorker Worker;
-                public System.Exception _Exception;
-                public string mResult;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.GetNotionalReportNameCompleted != null)) {
-                        this.Worker.Client.GetNotionalReportNameCompleted(this.Worker.Client, new GetNotionalReportNameCompletedEventArgs(new object[] {
-                                    this.mResult}, this._Exception, false, this.Worker.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.GetNotionalReportNameCompleted != null)) {
+                        this.GetNotionalReportNameCompleted(this, new GetNotionalReportNameCompletedEventArgs(new object[] {
+                                    mResult}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Stock limit request. Besides the zip result it returns the name of an XML file.
-        /// </summary>
-        private sealed class GetStockLimitDetailsWorker {
-            public QuanevoDataServiceClient Client;
-            public System.DateTime tdTransactionDate;
-            public object userState;
 
-            public void Run() {
+        public void getStockLimitDetailsAsync(System.DateTime tdTransactionDate, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string tcXmlFileName = string.Empty;
                 QuanevoDataServiceClient client;
-                GetStockLimitDetailsWorker.Outcome outcome = new GetStockLimitDetailsWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 // Empty, not null, if the call fails.
-                outcome.tcXmlFileName = string.Empty;
                 try {
-                    if (this.Client.TwoTier) {
-                        outcome.mResult = new BLL.bllStockLimit(this.Client.CurrentUserObj).getStockLimitDetails(tdTransactionDate, ref outcome.tcXmlFileName);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllStockLimit(this.CurrentUserObj).getStockLimitDetails(tdTransactionDate, ref tcXmlFileName);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         // The remote out parameter comes first, while the local ref parameter
                         // comes last.
-                        outcome.mResult = client.getStockLimitDetails(out outcome.tcXmlFileName, tdTransactionDate);
+                        mResult = client.getStockLimitDetails(out tcXmlFileName, tdTransactionDate);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetStockLimitDetailsWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-                public string tcXmlFileName;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.getStockLimitDetailsCompleted != null)) {
-                        this.Worker.Client.getStockLimitDetailsCompleted(this.Worker.Client, new getStockLimitDetailsCompletedEventArgs(new object[] {
-                                    this.mResult,
-                                    this.tcXmlFileName}, this._Exception, false, this.Worker.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.getStockLimitDetailsCompleted != null)) {
+                        this.getStockLimitDetailsCompleted(this, new getStockLimitDetailsCompletedEventArgs(new object[] {
+                                    mResult,
+                                    tcXmlFileName}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Takes no inputs apart from userState.
-        /// </summary>
-        private sealed class GetDepositoryListWorker {
-            public QuanevoDataServiceClient Client;
-            public object userState;
 
-            public void Run() {
+        public void getDepositoryListAsync(object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 QuanevoDataServiceClient client;
-                GetDepositoryListWorker.Outcome outcome = new GetDepositoryListWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) {
+                    if (this.TwoTier) {
                         // The local method is getDepositorName while the remote one is
                         // getDepositoryList. Keep the two in step if either is renamed.
-                        outcome.mResult = new BLL.bllBenificiaryToPool(this.Client.CurrentUserObj).getDepositorName();
+                        mResult = new BLL.bllBenificiaryToPool(this.CurrentUserObj).getDepositorName();
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
-                        outcome.mResult = client.getDepositoryList();
+                        mResult = client.getDepositoryList();
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetDepositoryListWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.getDepositoryListCompleted != null)) {
-                        this.Worker.Client.getDepositoryListCompleted(this.Worker.Client, new getDepositoryListCompletedEventArgs(new object[] {
-                                    this.mResult}, this._Exception, false, this.Worker.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.getDepositoryListCompleted != null)) {
+                        this.getDepositoryListCompleted(this, new getDepositoryListCompletedEventArgs(new object[] {
+                                    mResult}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// ClientCategory is forwarded unchanged to both paths.
-        /// </summary>
-        private sealed class GetNormalClientsWorker {
-            public QuanevoDataServiceClient Client;
-            public string ClientCategory;
-            public object userState;
 
-            public void Run() {
+        public void GetNormalClientsAsync(string ClientCategory, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 QuanevoDataServiceClient client;
-                GetNormalClientsWorker.Outcome outcome = new GetNormalClientsWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) {
-                        outcome.mResult = new BLL.bllBenificiaryToPool(this.Client.CurrentUserObj).GetNormalClients(ClientCategory);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBenificiaryToPool(this.CurrentUserObj).GetNormalClients(ClientCategory);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
-                        outcome.mResult = client.GetNormalClients(ClientCategory);
+                        mResult = client.GetNormalClients(ClientCategory);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetNormalClientsWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.GetNormalClientsCompleted != null)) {
-                        this.Worker.Client.GetNormalClientsCompleted(this.Worker.Client, new GetNormalClientsCompletedEventArgs(new object[] {
-                                    this.mResult}, this._Exception, false, this.Worker.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.GetNormalClientsCompleted != null)) {
+                        this.GetNormalClientsCompleted(this, new GetNormalClientsCompletedEventArgs(new object[] {
+                                    mResult}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Beneficiary-to-pool request. The local business method is GetBeneficiaryToPool, but the
-        /// service operation and the event are named GetBeneficiaryToClient.
-        /// </summary>
-        private sealed class GetBeneficiaryToClientWorker {
-            public QuanevoDataServiceClient Client;
-            public int tnDatasessionid;
-            public string tcCashsettlementfilter;
-            public string tcPhysicalsettlementfilter;
-            public string tcDematsettlementfilter;
-            public System.DateTime tdHoldingupto;
-            public string tcDpid;
-            public int tnProductpickup;
-            public int tnNotionalentries;
-            public string tcDepository;
-            public string tcFilepath;
-            public System.DateTime tdTransactiondate;
-            public string tcTransfercritieria;
-            public string tcBackend;
-            public System.DateTime tdExecutiondate;
-            public string ClientCategory;
-            public int tnIgnoreSpanclient;
-            public int tnOfferforbuy;
-            public string tcScripcode;
-            public string tcExchangecode;
-            public string tcBooktypecode;
-            public int tnSettlement;
-            public int tnIgnorePledgeqty;
-            public System.DateTime tdPledgedate;
-            public int tnCusaaccount;
-            public int tnUccInstruction;
-            public object userState;
 
-            public void Run() {
+        public void GetBeneficiaryToClientAsync(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, System.DateTime tdHoldingupto, string tcDpid, int tnProductpickup, int tnNotionalentries, string tcDepository, string tcFilepath, System.DateTime tdTransactiondate, string tcTransfercritieria, string tcBackend, System.DateTime tdExecutiondate, string ClientCategory, int tnIgnoreSpanclient, int tnOfferforbuy, string tcScripcode, string tcExchangecode, string tcBooktypecode, int tnSettlement, int tnIgnorePledgeqty, System.DateTime tdPledgedate, int tnCusaaccount, int tnUccInstruction, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string tblInstruction = string.Empty;
                 // Receives a second output from both paths that is never put into the event, so
                 // callers cannot see it.
                 string extraOutput;
                 QuanevoDataServiceClient client;
-                GetBeneficiaryToClientWorker.Outcome outcome = new GetBeneficiaryToClientWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 // Empty rather than null when the call fails.
-                outcome.tblInstruction = string.Empty;
                 extraOutput = string.Empty;
                 try {
-                    if (this.Client.TwoTier) {
+                    if (this.TwoTier) {
                         // Two ref outputs sit mid-list in the local call: tblInstruction after
                         // ClientCategory, and extraOutput after tnCusaaccount.
-                        outcome.mResult = new BLL.bllBenificiaryToPool(this.Client.CurrentUserObj).GetBeneficiaryToPool(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdHoldingupto, tcDpid, tnProductpickup, tnNotionalentries, tcDepository, tcFilepath, tdTransactiondate, tcTransfercritieria, tcBackend, tdExecutiondate, ClientCategory, ref outcome.tblInstruction, tnIgnoreSpanclient, tnOfferforbuy, tcScripcode, tcExchangecode, tcBooktypecode, tnSettlement, tnIgnorePledgeqty, tdPledgedate, tnCusaaccount, ref extraOutput, tnUccInstruction);
+                        mResult = new BLL.bllBenificiaryToPool(this.CurrentUserObj).GetBeneficiaryToPool(tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdHoldingupto, tcDpid, tnProductpickup, tnNotionalentries, tcDepository, tcFilepath, tdTransactiondate, tcTransfercritieria, tcBackend, tdExecutiondate, ClientCategory, ref tblInstruction, tnIgnoreSpanclient, tnOfferforbuy, tcScripcode, tcExchangecode, tcBooktypecode, tnSettlement, tnIgnorePledgeqty, tdPledgedate, tnCusaaccount, ref extraOutput, tnUccInstruction);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
                         // The remote call places tblInstruction first and extraOutput second to
                         // last. Any new argument must be added in the matching position in both
                         // calls.
-                        outcome.mResult = client.GetBeneficiaryToClient(out outcome.tblInstruction, tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdHoldingupto, tcDpid, tnProductpickup, tnNotionalentries, tcDepository, tcFilepath, tdTransactiondate, tcTransfercritieria, tcBackend, tdExecutiondate, ClientCategory, tnIgnoreSpanclient, tnOfferforbuy, tcScripcode, tcExchangecode, tcBooktypecode, tnSettlement, tnIgnorePledgeqty, tdPledgedate, tnCusaaccount, out extraOutput, tnUccInstruction);
+                        mResult = client.GetBeneficiaryToClient(out tblInstruction, tnDatasessionid, tcCashsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tdHoldingupto, tcDpid, tnProductpickup, tnNotionalentries, tcDepository, tcFilepath, tdTransactiondate, tcTransfercritieria, tcBackend, tdExecutiondate, ClientCategory, tnIgnoreSpanclient, tnOfferforbuy, tcScripcode, tcExchangecode, tcBooktypecode, tnSettlement, tnIgnorePledgeqty, tdPledgedate, tnCusaaccount, out extraOutput, tnUccInstruction);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetBeneficiaryToClientWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-                public string tblInstruction;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.GetBeneficiaryToClientCompleted != null)) {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.GetBeneficiaryToClientCompleted != null)) {
                         // Only the zip result and tblInstruction are reported, in that order.
-                        this.Worker.Client.GetBeneficiaryToClientCompleted(this.Worker.Client, new GetBeneficiaryToClientCompletedEventArgs(new object[] {
-                                    this.mResult,
-                                    this.tblInstruction}, this._Exception, false, this.Worker.userState));
+                        this.GetBeneficiaryToClientCompleted(this, new GetBeneficiaryToClientCompletedEventArgs(new object[] {
+                                    mResult,
+                                    tblInstruction}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Export request for beneficiary-to-pool transfers. Besides the zip result it returns a
-        /// warning message.
-        /// </summary>
-        private sealed class GetBenToPoolExportWorker {
-            public QuanevoDataServiceClient Client;
-            public string ListFileName;
-            public string BentopoolFile;
-            public string serial;
-            public string tcCertificatesubject;
-            public string tcDpcode;
-            public int tnDirectexport;
-            public int tndatasessionid;
-            public System.DateTime tdExecutiondate;
-            public string tcOperation;
-            public string tcTransfercriteria;
-            public int tnEdpmversion;
-            public int tnSpeedeexport;
-            public int tnPrefixformat;
-            public string tcTransferreasoncode;
-            public string tctransfer;
-            public int tnPhysicaltransfer;
-            public int tnOfferforbuy;
-            public int tnCusaaccount;
-            public string tcNseXmlfile;
-            public int tnEasiformat;
-            public int tnUccFormat;
-            public int tnBlockwithearlypayin;
-            public object userState;
 
-            public void Run() {
+        public void GetBenToPoolExportAsync(string ListFileName, string BentopoolFile, string serial, string tcCertificatesubject, string tcDpcode, int tnDirectexport, int tndatasessionid, System.DateTime tdExecutiondate, string tcOperation, string tcTransfercriteria, int tnEdpmversion, int tnSpeedeexport, int tnPrefixformat, string tcTransferreasoncode, string tctransfer, int tnPhysicaltransfer, int tnOfferforbuy, int tnCusaaccount, string tcNseXmlfile, int tnEasiformat, int tnUccFormat, int tnBlockwithearlypayin, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string WarningMsg = string.Empty;
                 QuanevoDataServiceClient client;
-                GetBenToPoolExportWorker.Outcome outcome = new GetBenToPoolExportWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 // Empty rather than null, so callers can test for a warning without a null check,
                 // even after a failure.
-                outcome.WarningMsg = string.Empty;
                 try {
-                    if (this.Client.TwoTier) {
+                    if (this.TwoTier) {
                         // WarningMsg is a ref parameter after tnCusaaccount here, and the first
                         // out parameter remotely.
-                        outcome.mResult = new BLL.bllBenificiaryToPool(this.Client.CurrentUserObj).GetBenToPoolExport(ListFileName, BentopoolFile, serial, tcCertificatesubject, tcDpcode, tnDirectexport, tndatasessionid, tdExecutiondate, tcOperation, tcTransfercriteria, tnEdpmversion, tnSpeedeexport, tnPrefixformat, tcTransferreasoncode, tctransfer, tnPhysicaltransfer, tnOfferforbuy, tnCusaaccount, ref outcome.WarningMsg, tcNseXmlfile, tnEasiformat, tnUccFormat, tnBlockwithearlypayin);
+                        mResult = new BLL.bllBenificiaryToPool(this.CurrentUserObj).GetBenToPoolExport(ListFileName, BentopoolFile, serial, tcCertificatesubject, tcDpcode, tnDirectexport, tndatasessionid, tdExecutiondate, tcOperation, tcTransfercriteria, tnEdpmversion, tnSpeedeexport, tnPrefixformat, tcTransferreasoncode, tctransfer, tnPhysicaltransfer, tnOfferforbuy, tnCusaaccount, ref WarningMsg, tcNseXmlfile, tnEasiformat, tnUccFormat, tnBlockwithearlypayin);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
-                        outcome.mResult = client.GetBenToPoolExport(out outcome.WarningMsg, ListFileName, BentopoolFile, serial, tcCertificatesubject, tcDpcode, tnDirectexport, tndatasessionid, tdExecutiondate, tcOperation, tcTransfercriteria, tnEdpmversion, tnSpeedeexport, tnPrefixformat, tcTransferreasoncode, tctransfer, tnPhysicaltransfer, tnOfferforbuy, tnCusaaccount, tcNseXmlfile, tnEasiformat, tnUccFormat, tnBlockwithearlypayin);
+                        mResult = client.GetBenToPoolExport(out WarningMsg, ListFileName, BentopoolFile, serial, tcCertificatesubject, tcDpcode, tnDirectexport, tndatasessionid, tdExecutiondate, tcOperation, tcTransfercriteria, tnEdpmversion, tnSpeedeexport, tnPrefixformat, tcTransferreasoncode, tctransfer, tnPhysicaltransfer, tnOfferforbuy, tnCusaaccount, tcNseXmlfile, tnEasiformat, tnUccFormat, tnBlockwithearlypayin);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetBenToPoolExportWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-                public string WarningMsg;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.GetBenToPoolExportCompleted != null)) {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.GetBenToPoolExportCompleted != null)) {
                         // The zip result goes at index 0 and the warning at index 1.
-                        this.Worker.Client.GetBenToPoolExportCompleted(this.Worker.Client, new GetBenToPoolExportCompletedEventArgs(new object[] {
-                                    this.mResult,
-                                    this.WarningMsg}, this._Exception, false, this.Worker.userState));
+                        this.GetBenToPoolExportCompleted(this, new GetBenToPoolExportCompletedEventArgs(new object[] {
+                                    mResult,
+                                    WarningMsg}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Update request for slip book usage. The result is a string, not a zip file.
-        /// </summary>
-        private sealed class UpdateSlipBookNumberUsedWorker {
-            public QuanevoDataServiceClient Client;
-            public int Used;
-            public string CBooktypeCode;
-            public int BookNumber;
-            public string slipBook;
-            public string ExchCode;
-            public object userState;
 
-            public void Run() {
+        public void UpdateSlipBookNumberUsedAsync(int Used, string CBooktypeCode, int BookNumber, string slipBook, string ExchCode, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                string mResult = null;
                 QuanevoDataServiceClient client;
-                UpdateSlipBookNumberUsedWorker.Outcome outcome = new UpdateSlipBookNumberUsedWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) {
+                    if (this.TwoTier) {
                         // The same five arguments in the same order go to both paths.
-                        outcome.mResult = new BLL.bllBenificiaryToPool(this.Client.CurrentUserObj).UpdateSlipBookNumberUsed(Used, CBooktypeCode, BookNumber, slipBook, ExchCode);
+                        mResult = new BLL.bllBenificiaryToPool(this.CurrentUserObj).UpdateSlipBookNumberUsed(Used, CBooktypeCode, BookNumber, slipBook, ExchCode);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
-                        outcome.mResult = client.UpdateSlipBookNumberUsed(Used, CBooktypeCode, BookNumber, slipBook, ExchCode);
+                        mResult = client.UpdateSlipBookNumberUsed(Used, CBooktypeCode, BookNumber, slipBook, ExchCode);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.UpdateSlipBookNumberUsedWorker Worker;
-                public System.Exception _Exception;
-                public string mResult;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.UpdateSlipBookNumberUsedCompleted != null)) {
-                        this.Worker.Client.UpdateSlipBookNumberUsedCompleted(this.Worker.Client, new UpdateSlipBookNumberUsedCompletedEventArgs(new object[] {
-                                    this.mResult}, this._Exception, false, this.Worker.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.UpdateSlipBookNumberUsedCompleted != null)) {
+                        this.UpdateSlipBookNumberUsedCompleted(this, new UpdateSlipBookNumberUsedCompletedEventArgs(new object[] {
+                                    mResult}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Transaction query request. Its filters overlap the notional P&amp;L worker and add an
-        /// exchange code and client code and name ranges.
-        /// </summary>
-        private sealed class GetTransactionsWorker {
-            public QuanevoDataServiceClient Client;
-            public int tnAngleselection;
-            public string tcClientfilter;
-            public string tcScripfilter;
-            public string tcCashhavingfilter;
-            public string tcFohavingfilter;
-            public string tcCashTransactiontype;
-            public string tcFoTransactiontype;
-            public string tcCashsettlementfilter;
-            public string tcFosettlementfilter;
-            public int tnStockExchangeCode;
-            public string tcStartclientcode;
-            public string tcEndclientcode;
-            public string tcStartclientname;
-            public string tcEndclientname;
-            public object userState;
 
-            public void Run() {
+        public void getTransactionsAsync(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, int tnStockExchangeCode, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 QuanevoDataServiceClient client;
-                GetTransactionsWorker.Outcome outcome = new GetTransactionsWorker.Outcome();
-                outcome.Worker = this;
-                outcome._Exception = null;
-                outcome.mResult = null;
                 try {
-                    if (this.Client.TwoTier) {
+                    if (this.TwoTier) {
                         // In two-tier mode this runs through bllTransactions, not the notional P&L
                         // business class.
-                        outcome.mResult = new BLL.bllTransactions(this.Client.CurrentUserObj).getTransactions(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tnStockExchangeCode, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname);
+                        mResult = new BLL.bllTransactions(this.CurrentUserObj).getTransactions(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tnStockExchangeCode, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname);
                     } else {
                         client = ServiceFactory.CreateQuanevoDataClient();
-                        outcome.mResult = client.getTransactions(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tnStockExchangeCode, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname);
+                        mResult = client.getTransactions(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tnStockExchangeCode, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname);
                     }
                 } catch (System.Exception ex) {
-                    outcome._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(outcome.RaiseCompleted));
-            }
-
-            internal sealed class Outcome {
-                public QuanevoDataServiceClient.GetTransactionsWorker Worker;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void RaiseCompleted() {
-                    if ((this.Worker.Client.getTransactionsCompleted != null)) {
-                        this.Worker.Client.getTransactionsCompleted(this.Worker.Client, new getTransactionsCompletedEventArgs(new object[] {
-                                    this.mResult}, this._Exception, false, this.Worker.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if ((this.getTransactionsCompleted != null)) {
+                        this.getTransactionsCompleted(this, new getTransactionsCompletedEventArgs(new object[] {
+                                    mResult}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed partial class GetNotionalProfitLossDosFileExcelWorker {
-            /// <summary>
-            /// Holds the request fields for the Excel variant of the notional P&amp;L file. Its Run
-            /// method is defined in another part of this partial class.
-            /// </summary>
-            public QuanevoDataServiceClient Client;
-            public string ClientCode;
-            public Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria;
-            public object userState;
-        }
     }
 }

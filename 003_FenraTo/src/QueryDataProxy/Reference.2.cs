@@ -386,659 +386,337 @@ namespace FenraTo.QueryDataProxy {
     /// <remarks/>
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
 
-        private sealed class GetSettlementDetailsCall {
-            public QuanevoDataServiceClient client;
-            public int tnDatasessionid;
-            public int tnAngleselection;
-            public string tcExchangecode;
-            public string tcBooktypecode;
-            public int tnSettlement;
-            public System.DateTime tdTransactiondate;
-            public string OptionName;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void getSettlementDetailsAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string OptionName, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getSettlementDetails(this.tnDatasessionid, this.tnAngleselection, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.OptionName);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllShortageDelivery(this.CurrentUserObj).getSettlementDetails(tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, OptionName);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.getSettlementDetails(this.tnDatasessionid, this.tnAngleselection, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, this.OptionName);
+                        mResult = serviceClient.getSettlementDetails(tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, OptionName);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetSettlementDetailsCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.getSettlementDetailsCompleted != null)
-                        this.call.client.getSettlementDetailsCompleted(this.call.client, new getSettlementDetailsCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getSettlementDetailsCompleted != null)
+                        this.getSettlementDetailsCompleted(this, new getSettlementDetailsCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class GetProbableShortageCall {
-            public QuanevoDataServiceClient client;
-            public Model.ShortageDeliveryEntity param;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void getProbableShortageAsync(Model.ShortageDeliveryEntity param, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getProbableShortage(this.param);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllShortageDelivery(this.CurrentUserObj).getProbableShortage(param);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.getProbableShortage(this.param);
+                        mResult = serviceClient.getProbableShortage(param);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetProbableShortageCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.getProbableShortageCompleted != null)
-                        this.call.client.getProbableShortageCompleted(this.call.client, new getProbableShortageCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getProbableShortageCompleted != null)
+                        this.getProbableShortageCompleted(this, new getProbableShortageCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class GetShortageDeliveryCall {
-            public QuanevoDataServiceClient client;
-            public int tnAngleselection;
-            public int tnDatasessionid;
-            public string tcBackEnd;
-            public string tcMainstring;
-            public string tcSubstring;
-            public int tnOnlymismatch;
-            public string tcShortagecriteria;
-            public string tcExchangecode;
-            public string tcBooktypecode;
-            public int tnStartsettlement;
-            public string tcNodelfilter;
-            public string tcPhysicalfilter;
-            public string tcDematfilter;
-            public string tcSettlementfilter;
-            public string tcExcelFileName;
-            public string tcFirmFilter;
-            public string tcProductfilter;
-            public System.DateTime tdMarketdate;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void getShortageDeliveryAsync(int tnAngleselection, int tnDatasessionid, string tcBackEnd, string tcMainstring, string tcSubstring, int tnOnlymismatch, string tcShortagecriteria, string tcExchangecode, string tcBooktypecode, int tnStartsettlement, string tcNodelfilter, string tcPhysicalfilter, string tcDematfilter, string tcSettlementfilter, string tcExcelFileName, string tcFirmFilter, string tcProductfilter, System.DateTime tdMarketdate, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortageDelivery(this.tnAngleselection, this.tnDatasessionid, this.tcBackEnd, this.tcMainstring, this.tcSubstring, this.tnOnlymismatch, this.tcShortagecriteria, this.tcExchangecode, this.tcBooktypecode, this.tnStartsettlement, this.tcNodelfilter, this.tcPhysicalfilter, this.tcDematfilter, this.tcSettlementfilter, this.tcExcelFileName, this.tcFirmFilter, this.tcProductfilter, this.tdMarketdate, false);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllShortageDelivery(this.CurrentUserObj).getShortageDelivery(tnAngleselection, tnDatasessionid, tcBackEnd, tcMainstring, tcSubstring, tnOnlymismatch, tcShortagecriteria, tcExchangecode, tcBooktypecode, tnStartsettlement, tcNodelfilter, tcPhysicalfilter, tcDematfilter, tcSettlementfilter, tcExcelFileName, tcFirmFilter, tcProductfilter, tdMarketdate, false);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.getShortageDelivery(this.tnAngleselection, this.tnDatasessionid, this.tcBackEnd, this.tcMainstring, this.tcSubstring, this.tnOnlymismatch, this.tcShortagecriteria, this.tcExchangecode, this.tcBooktypecode, this.tnStartsettlement, this.tcNodelfilter, this.tcPhysicalfilter, this.tcDematfilter, this.tcSettlementfilter, this.tcExcelFileName, this.tcFirmFilter, this.tcProductfilter, this.tdMarketdate);
+                        mResult = serviceClient.getShortageDelivery(tnAngleselection, tnDatasessionid, tcBackEnd, tcMainstring, tcSubstring, tnOnlymismatch, tcShortagecriteria, tcExchangecode, tcBooktypecode, tnStartsettlement, tcNodelfilter, tcPhysicalfilter, tcDematfilter, tcSettlementfilter, tcExcelFileName, tcFirmFilter, tcProductfilter, tdMarketdate);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetShortageDeliveryCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.getShortageDeliveryCompleted != null)
-                        this.call.client.getShortageDeliveryCompleted(this.call.client, new getShortageDeliveryCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getShortageDeliveryCompleted != null)
+                        this.getShortageDeliveryCompleted(this, new getShortageDeliveryCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class GetShortDeliveryDosFileCall {
-            public QuanevoDataServiceClient client;
-            public Model.ShortageDeliveryEntity objShortageDeliveryEntity;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void getShortDeliveryDosFileAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortDeliveryDosFile(this.objShortageDeliveryEntity);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllShortageDelivery(this.CurrentUserObj).getShortDeliveryDosFile(objShortageDeliveryEntity);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.getShortDeliveryDosFile(this.objShortageDeliveryEntity);
+                        mResult = serviceClient.getShortDeliveryDosFile(objShortageDeliveryEntity);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetShortDeliveryDosFileCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.getShortDeliveryDosFileCompleted != null)
-                        this.call.client.getShortDeliveryDosFileCompleted(this.call.client, new getShortDeliveryDosFileCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getShortDeliveryDosFileCompleted != null)
+                        this.getShortDeliveryDosFileCompleted(this, new getShortDeliveryDosFileCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class GetProbableShortDosFileCall {
-            public QuanevoDataServiceClient client;
-            public Model.ShortageDeliveryEntity objShortageDeliveryEntity;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void getProbableShortDosFileAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getProbableShortDosFile(this.objShortageDeliveryEntity);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllShortageDelivery(this.CurrentUserObj).getProbableShortDosFile(objShortageDeliveryEntity);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.getProbableShortDosFile(this.objShortageDeliveryEntity);
+                        mResult = serviceClient.getProbableShortDosFile(objShortageDeliveryEntity);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetProbableShortDosFileCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.getProbableShortDosFileCompleted != null)
-                        this.call.client.getProbableShortDosFileCompleted(this.call.client, new getProbableShortDosFileCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getProbableShortDosFileCompleted != null)
+                        this.getProbableShortDosFileCompleted(this, new getProbableShortDosFileCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class GetShortageReportNameCall {
-            public QuanevoDataServiceClient client;
-            public Model.ShortageDeliveryEntity objShortageDeliveryEntity;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void GetShortageReportNameAsync(Model.ShortageDeliveryEntity objShortageDeliveryEntity, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                string mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        Model.ShortageDeliveryEntity entity = this.objShortageDeliveryEntity;
-                        completion.mResult = new BLL.bllShortageDelivery(this.client.CurrentUserObj).getShortageDeliveryRpt(entity.AngleSelection, 1, "Oracle", " ", " ", 1, entity.TransactionType, entity.ExchangeCode, entity.BookType, entity.Settlement, entity.NodelFilter, entity.PhysicalFilter, entity.DematFilter, entity.SettlementFilter, string.Empty, entity.tcProductfilter, entity.tdMarketdate, entity);
+                    if (this.TwoTier) {
+                        Model.ShortageDeliveryEntity entity = objShortageDeliveryEntity;
+                        mResult = new BLL.bllShortageDelivery(this.CurrentUserObj).getShortageDeliveryRpt(entity.AngleSelection, 1, "Oracle", " ", " ", 1, entity.TransactionType, entity.ExchangeCode, entity.BookType, entity.Settlement, entity.NodelFilter, entity.PhysicalFilter, entity.DematFilter, entity.SettlementFilter, string.Empty, entity.tcProductfilter, entity.tdMarketdate, entity);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.GetShortageReportName(this.objShortageDeliveryEntity);
+                        mResult = serviceClient.GetShortageReportName(objShortageDeliveryEntity);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetShortageReportNameCall call;
-                public System.Exception _Exception;
-                public string mResult;
-
-                public void Raise() {
-                    if (this.call.client.GetShortageReportNameCompleted != null)
-                        this.call.client.GetShortageReportNameCompleted(this.call.client, new GetShortageReportNameCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetShortageReportNameCompleted != null)
+                        this.GetShortageReportNameCompleted(this, new GetShortageReportNameCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class GetAllCompaniesCall {
-            public QuanevoDataServiceClient client;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void getAllCompaniesAsync(object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getAllCompanies();
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBeneficiaryPOAStock(this.CurrentUserObj).getAllCompanies();
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.getAllCompanies();
+                        mResult = serviceClient.getAllCompanies();
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetAllCompaniesCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.getAllCompaniesCompleted != null)
-                        this.call.client.getAllCompaniesCompleted(this.call.client, new getAllCompaniesCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getAllCompaniesCompleted != null)
+                        this.getAllCompaniesCompleted(this, new getAllCompaniesCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class GetBenMasterCall {
-            public QuanevoDataServiceClient client;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void getBenMasterAsync(object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBenMaster();
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBeneficiaryPOAStock(this.CurrentUserObj).getBenMaster();
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.getBenMaster();
+                        mResult = serviceClient.getBenMaster();
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetBenMasterCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.getBenMasterCompleted != null)
-                        this.call.client.getBenMasterCompleted(this.call.client, new getBenMasterCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getBenMasterCompleted != null)
+                        this.getBenMasterCompleted(this, new getBenMasterCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class GetStockAcrossBeneficiaryCall {
-            public QuanevoDataServiceClient client;
-            public string tcExchangecode;
-            public string tcBendpcode;
-            public string tcBendpid;
-            public System.DateTime tdStartdate;
-            public System.DateTime tdEnddate;
-            public System.DateTime tdPoadate;
-            public System.DateTime tdMarketdate;
-            public string tcStartcode;
-            public string tcEndcode;
-            public string tcBackend;
-            public int tnAngleselection;
-            public int tnDatasessionid;
-            public string tcDbfalias;
-            public string tcMainstring;
-            public string tcSubstring;
-            public int tnEntireexchange;
-            public int tnEntiredp;
-            public int tnEntiredate;
-            public int tnEntireclients;
-            public int tnLasclients;
-            public int tnLastvaluation;
-            public int tnIlliquidpickup;
-            public System.DateTime tdIlliquiddate;
-            public string tcPerPoastring;
-            public string ExcelFileName;
-            public int tnEntirescrips;
-            public string tcStartscripcode;
-            public string tcEndscripcode;
-            public int tnEntireproduct;
-            public string tcProductcode;
-            public int tnSebimtfclients;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void getStockAcrossBeneficiaryAsync(string tcExchangecode, string tcBendpcode, string tcBendpid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdMarketdate, string tcStartcode, string tcEndcode, string tcBackend, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireexchange, int tnEntiredp, int tnEntiredate, int tnEntireclients, int tnLasclients, int tnLastvaluation, int tnIlliquidpickup, System.DateTime tdIlliquiddate, string tcPerPoastring, string ExcelFileName, int tnEntirescrips, string tcStartscripcode, string tcEndscripcode, int tnEntireproduct, string tcProductcode, int tnSebimtfclients, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBeneficiaryGrid(this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.ExcelFileName, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBeneficiaryPOAStock(this.CurrentUserObj).getBeneficiaryGrid(tcExchangecode, tcBendpcode, tcBendpid, tdStartdate, tdEnddate, tdPoadate, tdMarketdate, tcStartcode, tcEndcode, tcBackend, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tnEntireexchange, tnEntiredp, tnEntiredate, tnEntireclients, tnLasclients, tnLastvaluation, tnIlliquidpickup, tdIlliquiddate, tcPerPoastring, ExcelFileName, tnEntirescrips, tcStartscripcode, tcEndscripcode, tnEntireproduct, tcProductcode, tnSebimtfclients);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.getStockAcrossBeneficiary(this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.ExcelFileName, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
+                        mResult = serviceClient.getStockAcrossBeneficiary(tcExchangecode, tcBendpcode, tcBendpid, tdStartdate, tdEnddate, tdPoadate, tdMarketdate, tcStartcode, tcEndcode, tcBackend, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tnEntireexchange, tnEntiredp, tnEntiredate, tnEntireclients, tnLasclients, tnLastvaluation, tnIlliquidpickup, tdIlliquiddate, tcPerPoastring, ExcelFileName, tnEntirescrips, tcStartscripcode, tcEndscripcode, tnEntireproduct, tcProductcode, tnSebimtfclients);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetStockAcrossBeneficiaryCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.getStockAcrossBeneficiaryCompleted != null)
-                        this.call.client.getStockAcrossBeneficiaryCompleted(this.call.client, new getStockAcrossBeneficiaryCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getStockAcrossBeneficiaryCompleted != null)
+                        this.getStockAcrossBeneficiaryCompleted(this, new getStockAcrossBeneficiaryCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class GetBeneficiaryPOADosFileCall {
-            public QuanevoDataServiceClient client;
-            public string ctxtFilename;
-            public string p_OutputType;
-            public int tnCopies;
-            public string telnoFen;
-            public string tcExchangecode;
-            public string tcBendpcode;
-            public string tcBendpid;
-            public System.DateTime tdStartdate;
-            public System.DateTime tdEnddate;
-            public System.DateTime tdPoadate;
-            public System.DateTime tdMarketdate;
-            public string tcStartcode;
-            public string tcEndcode;
-            public string tcBackend;
-            public int tnAngleselection;
-            public int tnDatasessionid;
-            public string tcDbfalias;
-            public string tcMainstring;
-            public string tcSubstring;
-            public int tnEntireexchange;
-            public int tnEntiredp;
-            public int tnEntiredate;
-            public int tnEntireclients;
-            public int tnLasclients;
-            public int tnLastvaluation;
-            public int tnIlliquidpickup;
-            public System.DateTime tdIlliquiddate;
-            public string tcPerPoastring;
-            public Model.BeneficiaryPOAStockEntity o;
-            public int tnEntirescrips;
-            public string tcStartscripcode;
-            public string tcEndscripcode;
-            public int tnEntireproduct;
-            public string tcProductcode;
-            public int tnSebimtfclients;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void getBeneficiaryPOADosFileAsync(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, string tcExchangecode, string tcBendpcode, string tcBendpid,System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdMarketdate, string tcStartcode, string tcEndcode, string tcBackend, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireexchange, int tnEntiredp, int tnEntiredate, int tnEntireclients, int tnLasclients, int tnLastvaluation, int tnIlliquidpickup, System.DateTime tdIlliquiddate, string tcPerPoastring, Model.BeneficiaryPOAStockEntity o, int tnEntirescrips, string tcStartscripcode, string tcEndscripcode, int tnEntireproduct, string tcProductcode, int tnSebimtfclients, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getBeneficiaryPOADosFile(this.ctxtFilename, this.p_OutputType, this.tnCopies, this.telnoFen, this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.o, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBeneficiaryPOAStock(this.CurrentUserObj).getBeneficiaryPOADosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen, tcExchangecode, tcBendpcode, tcBendpid, tdStartdate, tdEnddate, tdPoadate, tdMarketdate, tcStartcode, tcEndcode, tcBackend, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tnEntireexchange, tnEntiredp, tnEntiredate, tnEntireclients, tnLasclients, tnLastvaluation, tnIlliquidpickup, tdIlliquiddate, tcPerPoastring, o, tnEntirescrips, tcStartscripcode, tcEndscripcode, tnEntireproduct, tcProductcode, tnSebimtfclients);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.getBeneficiaryPOADosFile(this.ctxtFilename, this.p_OutputType, this.tnCopies, this.telnoFen, this.tcExchangecode, this.tcBendpcode, this.tcBendpid, this.tdStartdate, this.tdEnddate, this.tdPoadate, this.tdMarketdate, this.tcStartcode, this.tcEndcode, this.tcBackend, this.tnAngleselection, this.tnDatasessionid, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnEntireexchange, this.tnEntiredp, this.tnEntiredate, this.tnEntireclients, this.tnLasclients, this.tnLastvaluation, this.tnIlliquidpickup, this.tdIlliquiddate, this.tcPerPoastring, this.o, this.tnEntirescrips, this.tcStartscripcode, this.tcEndscripcode, this.tnEntireproduct, this.tcProductcode, this.tnSebimtfclients);
+                        mResult = serviceClient.getBeneficiaryPOADosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen, tcExchangecode, tcBendpcode, tcBendpid, tdStartdate, tdEnddate, tdPoadate, tdMarketdate, tcStartcode, tcEndcode, tcBackend, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tnEntireexchange, tnEntiredp, tnEntiredate, tnEntireclients, tnLasclients, tnLastvaluation, tnIlliquidpickup, tdIlliquiddate, tcPerPoastring, o, tnEntirescrips, tcStartscripcode, tcEndscripcode, tnEntireproduct, tcProductcode, tnSebimtfclients);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetBeneficiaryPOADosFileCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.getBeneficiaryPOADosFileCompleted != null)
-                        this.call.client.getBeneficiaryPOADosFileCompleted(this.call.client, new getBeneficiaryPOADosFileCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getBeneficiaryPOADosFileCompleted != null)
+                        this.getBeneficiaryPOADosFileCompleted(this, new getBeneficiaryPOADosFileCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class GetClientAccFilterCall {
-            public QuanevoDataServiceClient client;
-            public int tnAngleselection;
-            public string lcFilter;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void getClientAccFilterAsync(int tnAngleselection, string lcFilter, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllBeneficiaryPOAStock(this.client.CurrentUserObj).getClientAccFilter(this.tnAngleselection, this.lcFilter);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllBeneficiaryPOAStock(this.CurrentUserObj).getClientAccFilter(tnAngleselection, lcFilter);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.getClientAccFilter(this.tnAngleselection, this.lcFilter);
+                        mResult = serviceClient.getClientAccFilter(tnAngleselection, lcFilter);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public GetClientAccFilterCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.getClientAccFilterCompleted != null)
-                        this.call.client.getClientAccFilterCompleted(this.call.client, new getClientAccFilterCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getClientAccFilterCompleted != null)
+                        this.getClientAccFilterCompleted(this, new getClientAccFilterCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class ClientControlDetailsCall {
-            public QuanevoDataServiceClient client;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void ClientControlDetailsAsync(object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControlDetails();
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllClientControl(this.CurrentUserObj).ClientControlDetails();
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.ClientControlDetails();
+                        mResult = serviceClient.ClientControlDetails();
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public ClientControlDetailsCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.ClientControlDetailsCompleted != null)
-                        this.call.client.ClientControlDetailsCompleted(this.call.client, new ClientControlDetailsCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ClientControlDetailsCompleted != null)
+                        this.ClientControlDetailsCompleted(this, new ClientControlDetailsCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class ClientControlExchPrefCall {
-            public QuanevoDataServiceClient client;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
+        public void ClientControlExchPrefAsync(object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControlExchPref();
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllClientControl(this.CurrentUserObj).ClientControlExchPref();
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.ClientControlExchPref();
+                        mResult = serviceClient.ClientControlExchPref();
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public ClientControlExchPrefCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-
-                public void Raise() {
-                    if (this.call.client.ClientControlExchPrefCompleted != null)
-                        this.call.client.ClientControlExchPrefCompleted(this.call.client, new ClientControlExchPrefCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ClientControlExchPrefCompleted != null)
+                        this.ClientControlExchPrefCompleted(this, new ClientControlExchPrefCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class ClientControlCall {
-            public QuanevoDataServiceClient client;
-            public System.DateTime tdStartdate;
-            public System.DateTime tdEnddate;
-            public int tnAngleselection;
-            public int tnDatasessionid;
-            public string tcBackend;
-            public string tcDbfalias;
-            public string tcMainstring;
-            public string tcSubstring;
-            public int tnIgnorefirmnumber;
-            public int tnIgnoresubbroker;
-            public System.DateTime tdSpandate;
-            public int tnApplycredit;
-            public int tnIncludebenbalance;
-            public System.DateTime tdPoadate;
-            public string tcFirmfilter;
-            public int tnEntireZone;
-            public string tcZoneFilter;
-            public int tnEntireRegion;
-            public string tcRegionfilter;
-            public int tnEntirebranch;
-            public string tcBranchfilter;
-            public string tcFamilyfilter;
-            public string tcSubgroupfilter;
-            public string tcTeamleaderfilter;
-            public string tcIntroducerfilter;
-            public string tcRelmanagerfilter;
-            public string tcDealerfilter;
-            public System.DateTime tdMarketdate;
-            public int tnUptodate;
-            public string PreFinancialYear;
-            public int tnApprovedscrips;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
-                completion.p_OutputType = string.Empty;
+        public void ClientControlAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorefirmnumber, int tnIgnoresubbroker, System.DateTime tdSpandate, int tnApplycredit, int tnIncludebenbalance, System.DateTime tdPoadate, string tcFirmfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFamilyfilter, string tcSubgroupfilter, string tcTeamleaderfilter, string tcIntroducerfilter, string tcRelmanagerfilter, string tcDealerfilter, System.DateTime tdMarketdate, int tnUptodate, string PreFinancialYear, int tnApprovedscrips, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).ClientControl(this.tdStartdate, this.tdEnddate, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnIgnorefirmnumber, this.tnIgnoresubbroker, this.tdSpandate, this.tnApplycredit, this.tnIncludebenbalance, this.tdPoadate, this.tcFirmfilter, this.tnEntireZone, this.tcZoneFilter, this.tnEntireRegion, this.tcRegionfilter, this.tnEntirebranch, this.tcBranchfilter, this.tcFamilyfilter, this.tcSubgroupfilter, this.tcTeamleaderfilter, this.tcIntroducerfilter, this.tcRelmanagerfilter, this.tcDealerfilter, this.tdMarketdate, this.tnUptodate, this.PreFinancialYear, ref completion.p_OutputType, this.tnApprovedscrips, false);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllClientControl(this.CurrentUserObj).ClientControl(tdStartdate, tdEnddate, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorefirmnumber, tnIgnoresubbroker, tdSpandate, tnApplycredit, tnIncludebenbalance, tdPoadate, tcFirmfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFamilyfilter, tcSubgroupfilter, tcTeamleaderfilter, tcIntroducerfilter, tcRelmanagerfilter, tcDealerfilter, tdMarketdate, tnUptodate, PreFinancialYear, ref p_OutputType, tnApprovedscrips, false);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.ClientControl(out completion.p_OutputType, this.tdStartdate, this.tdEnddate, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcDbfalias, this.tcMainstring, this.tcSubstring, this.tnIgnorefirmnumber, this.tnIgnoresubbroker, this.tdSpandate, this.tnApplycredit, this.tnIncludebenbalance, this.tdPoadate, this.tcFirmfilter, this.tnEntireZone, this.tcZoneFilter, this.tnEntireRegion, this.tcRegionfilter, this.tnEntirebranch, this.tcBranchfilter, this.tcFamilyfilter, this.tcSubgroupfilter, this.tcTeamleaderfilter, this.tcIntroducerfilter, this.tcRelmanagerfilter, this.tcDealerfilter, this.tdMarketdate, this.tnUptodate, this.PreFinancialYear, this.tnApprovedscrips);
+                        mResult = serviceClient.ClientControl(out p_OutputType, tdStartdate, tdEnddate, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tnIgnorefirmnumber, tnIgnoresubbroker, tdSpandate, tnApplycredit, tnIncludebenbalance, tdPoadate, tcFirmfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcFamilyfilter, tcSubgroupfilter, tcTeamleaderfilter, tcIntroducerfilter, tcRelmanagerfilter, tcDealerfilter, tdMarketdate, tnUptodate, PreFinancialYear, tnApprovedscrips);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public ClientControlCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-                public string p_OutputType;
-
-                public void Raise() {
-                    if (this.call.client.ClientControlCompleted != null)
-                        this.call.client.ClientControlCompleted(this.call.client, new ClientControlCompletedEventArgs(new object[] { this.mResult, this.p_OutputType }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ClientControlCompleted != null)
+                        this.ClientControlCompleted(this, new ClientControlCompletedEventArgs(new object[] { mResult, p_OutputType }, _Exception, false, userState));
+                }));
+            });
         }
 
-        private sealed class ClientcontrolbreakupCall {
-            public QuanevoDataServiceClient client;
-            public int tnAngleselection;
-            public string tcMainstring;
-            public string tcSubstring;
-            public string tcFirmFilter;
-            public System.DateTime tdPoadate;
-            public int tnProductgroup;
-            public string tcClientcode;
-            public string tcBranchcode;
-            public int tnIgnorecusaaccount;
-            public double tnAboveage;
-            public System.DateTime tdMarketdate;
-            public System.DateTime tdSpandate;
-            public object userState;
 
-            public void Execute() {
-                Completion completion = new Completion();
-                completion.call = this;
-                completion._Exception = null;
-                completion.mResult = null;
-                completion.p_OutputType = string.Empty;
+        public void ClientcontrolbreakupAsync(int tnAngleselection, string tcMainstring, string tcSubstring, string tcFirmFilter, System.DateTime tdPoadate, int tnProductgroup, string tcClientcode, string tcBranchcode, int tnIgnorecusaaccount, double tnAboveage, System.DateTime tdMarketdate, System.DateTime tdSpandate, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
                 try {
-                    if (this.client.TwoTier) {
-                        completion.mResult = new BLL.bllClientControl(this.client.CurrentUserObj).Clientcontrolbreakup(this.tnAngleselection, this.tcMainstring, this.tcSubstring, this.tcFirmFilter, this.tdPoadate, this.tnProductgroup, this.tcClientcode, this.tcBranchcode, this.tnIgnorecusaaccount, this.tnAboveage, this.tdMarketdate, this.tdSpandate);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllClientControl(this.CurrentUserObj).Clientcontrolbreakup(tnAngleselection, tcMainstring, tcSubstring, tcFirmFilter, tdPoadate, tnProductgroup, tcClientcode, tcBranchcode, tnIgnorecusaaccount, tnAboveage, tdMarketdate, tdSpandate);
                     } else {
                         QuanevoDataServiceClient serviceClient = ServiceFactory.CreateQuanevoDataClient();
-                        completion.mResult = serviceClient.Clientcontrolbreakup(this.tnAngleselection, this.tcMainstring, this.tcSubstring, this.tcFirmFilter, this.tdPoadate, this.tnProductgroup, this.tcClientcode, this.tcBranchcode, this.tnIgnorecusaaccount, this.tnAboveage, this.tdMarketdate, this.tdSpandate);
+                        mResult = serviceClient.Clientcontrolbreakup(tnAngleselection, tcMainstring, tcSubstring, tcFirmFilter, tdPoadate, tnProductgroup, tcClientcode, tcBranchcode, tnIgnorecusaaccount, tnAboveage, tdMarketdate, tdSpandate);
                     }
                 } catch (System.Exception ex) {
-                    completion._Exception = ex;
+                    _Exception = ex;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.Raise));
-            }
-
-            internal sealed class Completion {
-                public ClientcontrolbreakupCall call;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-                public string p_OutputType;
-
-                public void Raise() {
-                    if (this.call.client.ClientcontrolbreakupCompleted != null)
-                        this.call.client.ClientcontrolbreakupCompleted(this.call.client, new ClientcontrolbreakupCompletedEventArgs(new object[] { this.mResult, this.p_OutputType }, this._Exception, false, this.call.userState));
-                }
-            }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ClientcontrolbreakupCompleted != null)
+                        this.ClientcontrolbreakupCompleted(this, new ClientcontrolbreakupCompletedEventArgs(new object[] { mResult, p_OutputType }, _Exception, false, userState));
+                }));
+            });
         }
     }
 }

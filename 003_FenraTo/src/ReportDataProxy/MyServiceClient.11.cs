@@ -7,124 +7,25 @@ namespace FenraTo.ReportDataProxy {
         /// compare-and-swap loop, so subscribing and unsubscribing from several threads at once
         /// never loses a handler.
         /// </summary>
-        public event System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs> GetLiqLayoutDetail_WPFCompleted {
-            add {
-                // Take a snapshot of the current handler list first. Delegates are immutable, so
-                // Combine builds a new list and leaves the snapshot as it was.
-                var eventHandler = adpk;
-                var updatedEventHandler = (System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                // The swap only succeeds if the field still holds the snapshot. If another thread
-                // subscribed or unsubscribed in between, the comparison fails and the loop runs
-                // again, so that thread's change is not overwritten.
-                while (System.Threading.Interlocked.CompareExchange(ref adpk, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    // Re-read the field after a lost race and rebuild the new list from the latest
-                    // value, not the old snapshot.
-                    eventHandler = adpk;
-                    updatedEventHandler = (System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            // Unsubscribing uses the same loop with Delegate.Remove. Removing a handler that was
-            // never added leaves the list as it is, and removing the last handler sets the field
-            // to null.
-            remove {
-                var eventHandler = adpk;
-                // Remove takes out only the last matching occurrence, so a handler added twice has
-                // to be removed twice before it stops firing.
-                var updatedEventHandler = (System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                // If nothing changed between the read and the swap, this loop does not repeat. It
-                // only spins while other threads keep changing the same field.
-                while (System.Threading.Interlocked.CompareExchange(ref adpk, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpk;
-                    updatedEventHandler = (System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<GetLiqLayoutDetail_WPFCompletedEventArgs> GetLiqLayoutDetail_WPFCompleted;
         
         /// <summary>
-        /// Completion event for sending liquidation letter mail. Its handlers are kept in adpl with
+        /// Completion event for sending liquidation letter mail. Its handlers are kept in SendLiquidationLetterMailCompleted with
         /// the same compare-and-swap pattern as above.
         /// </summary>
-        public event System.EventHandler<SendLiquidationLetterMailCompletedEventArgs> SendLiquidationLetterMailCompleted {
-            add {
-                var eventHandler = adpl;
-                var updatedEventHandler = (System.EventHandler<SendLiquidationLetterMailCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                // Each event has its own backing field, so a retry here never blocks or delays
-                // changes to any other event.
-                while (System.Threading.Interlocked.CompareExchange(ref adpl, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpl;
-                    updatedEventHandler = (System.EventHandler<SendLiquidationLetterMailCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpl;
-                var updatedEventHandler = (System.EventHandler<SendLiquidationLetterMailCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                // Unsubscribing compares against adpl alone. Changes to the other events' fields
-                // never force a retry here.
-                while (System.Threading.Interlocked.CompareExchange(ref adpl, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpl;
-                    updatedEventHandler = (System.EventHandler<SendLiquidationLetterMailCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<SendLiquidationLetterMailCompletedEventArgs> SendLiquidationLetterMailCompleted;
         
         /// <summary>
-        /// Completion event for the contract print call, backed by adpm. The field and the delegate
+        /// Completion event for the contract print call, backed by GetExContractprintCompleted. The field and the delegate
         /// type have to match in every line of both accessors, or handlers end up in the wrong list
         /// or the cast fails.
         /// </summary>
-        public event System.EventHandler<GetExContractprintCompletedEventArgs> GetExContractprintCompleted {
-            add {
-                var eventHandler = adpm;
-                var updatedEventHandler = (System.EventHandler<GetExContractprintCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                // The cast back to the typed EventHandler is needed because Delegate.Combine
-                // returns the base Delegate type. The compare-and-swap works on references, so no
-                // lock is held.
-                while (System.Threading.Interlocked.CompareExchange(ref adpm, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpm;
-                    updatedEventHandler = (System.EventHandler<GetExContractprintCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpm;
-                var updatedEventHandler = (System.EventHandler<GetExContractprintCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpm, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpm;
-                    updatedEventHandler = (System.EventHandler<GetExContractprintCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<GetExContractprintCompletedEventArgs> GetExContractprintCompleted;
         
         /// <summary>
-        /// Completion event for the cash equivalents call, backed by adpn.
+        /// Completion event for the cash equivalents call, backed by GetCashEquivalentsCompleted.
         /// </summary>
-        public event System.EventHandler<GetCashEquivalentsCompletedEventArgs> GetCashEquivalentsCompleted {
-            add {
-                var eventHandler = adpn;
-                var updatedEventHandler = (System.EventHandler<GetCashEquivalentsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                // If value is null, Combine returns the current list unchanged, so the swap
-                // succeeds and nothing is added.
-                while (System.Threading.Interlocked.CompareExchange(ref adpn, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpn;
-                    updatedEventHandler = (System.EventHandler<GetCashEquivalentsCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value));
-                }
-            }
-            remove {
-                var eventHandler = adpn;
-                var updatedEventHandler = (System.EventHandler<GetCashEquivalentsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                while (System.Threading.Interlocked.CompareExchange(ref adpn, updatedEventHandler, eventHandler) != eventHandler)
-                {
-                    eventHandler = adpn;
-                    updatedEventHandler = (System.EventHandler<GetCashEquivalentsCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value));
-                }
-            }
-        }
+        public event System.EventHandler<GetCashEquivalentsCompletedEventArgs> GetCashEquivalentsCompleted;
         
         /// <summary>
         /// Completion event for the collateral register print call, backed by adpo. The lowercase

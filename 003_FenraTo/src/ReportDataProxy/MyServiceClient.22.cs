@@ -4,35 +4,7 @@ namespace FenraTo.ReportDataProxy {
 
     public partial class MyServiceClient : System.ServiceModel.ClientBase<FenraTo.ReportDataProxy.MyService>, FenraTo.ReportDataProxy.MyService {
 
-        /// <summary>
-        /// Fire-and-forget wrapper for the contract print request. The caller keeps no handle, so
-        /// it cannot await completion, cancel, or tell whether the request was sent. Any outcome
-        /// has to arrive through whatever the channel operation does with userState.
-        /// </summary>
-        public void GetExContractprintAsync(System.Collections.Generic.List<Model.Institutionalsumm> _ListContract, System.DateTime tdTrandate, int tnInstrateupdate, string tcOutput, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcScripfilter, int tnPrintbouncedcontract, string tcClientfilter, int tnOnlyfailures, int tnSortorder, int tnNewFormat, int tnUseStrikeprice, string tcOptionname, bool tblasttradedt, string GetExContract, int tnNoofCopies, int tnGSTContract, string tcBuysellindicator, int tnEnableclearcorp, int tnentireproduct, int tnproductcode, object userState = null) {
-            // StartNew queues this lambda on the thread pool and the method returns at once,
-            // before the channel call has been made. Nothing holds the returned Task, so an
-            // exception thrown by the call, such as a faulted channel or a timeout, is never
-            // observed by the caller and no result or error surfaces here.
-            System.Threading.Tasks.Task.Factory.StartNew(() => {
-                // The lambda captures the _ListContract reference, not a snapshot of it. If the
-                // caller adds to or clears the list after this method returns but before the pool
-                // thread runs, the request carries the changed contents.
-                base.Channel.GetExContractprintAsync(_ListContract, tdTrandate, tnInstrateupdate, tcOutput, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, tcScripfilter, tnPrintbouncedcontract, tcClientfilter, tnOnlyfailures, tnSortorder, tnNewFormat, tnUseStrikeprice, tcOptionname, tblasttradedt, GetExContract, tnNoofCopies, tnGSTContract, tcBuysellindicator, tnEnableclearcorp, tnentireproduct, tnproductcode, userState);
-            });
-        }
 
-        /// <summary>
-        /// Same background pattern as the other methods here. Two calls made back to back are
-        /// queued as separate tasks, so they may reach the service in either order.
-        /// </summary>
-        public void GetCashEquivalentsAsync(int tdAngleSelection, string tcCollateralstatus, int EntireDates, System.DateTime StartDate, System.DateTime EndDate, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => {
-                // base.Channel is read on the pool thread, not the calling thread, so the client
-                // must not be closed or aborted until the queued calls have run.
-                base.Channel.GetCashEquivalentsAsync(tdAngleSelection, tcCollateralstatus, EntireDates, StartDate, EndDate, userState);
-            });
-        }
 
         /// <summary>
         /// _Param is captured by reference. Changes the caller makes to it after this returns can

@@ -10,862 +10,480 @@ namespace FenraTo.ReportDataProxy
 
     public partial class MyServiceClient : ClientBase<MyService>, MyService
     {
-        private sealed partial class ggu
-        {
-            public void avwj()
-            {
+
+        public void getDailyTransactionDosAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string tcExchBooktyp, string tcTrnsactionType, int tnFileType, int tncopies, string tcfilename, string OptionType, System.DateTime DtStartDate, System.DateTime DtEndDate, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
-                state.p_OutputType = string.Empty;
                 try
                 {
-                    if (avwi.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwi.CurrentUserObj).getDailyTransactionDos(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, ref state.p_OutputType, DtStartDate, DtEndDate);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getDailyTransactionDos(tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, ref p_OutputType, DtStartDate, DtEndDate);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.getDailyTransactionDos(out state.p_OutputType, tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, DtStartDate, DtEndDate);
+                        mResult = client.getDailyTransactionDos(out p_OutputType, tnAngleselection, tcCashsettlementfilter, tcFosettlementfilter, tdTransactiondate, tcExchBooktyp, tcTrnsactionType, tnFileType, tncopies, tcfilename, OptionType, DtStartDate, DtEndDate);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ggu Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-                public string p_OutputType;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avwi.adsx != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getDailyTransactionDosCompleted != null)
                     {
-                        this.Request.avwi.adsx(this.Request.avwi, new getDailyTransactionDosCompletedEventArgs(new object[] { this.mResult, this.p_OutputType }, this._Exception, false, (object) this.Request.userState));
+                        this.getDailyTransactionDosCompleted(this, new getDailyTransactionDosCompletedEventArgs(new object[] { mResult, p_OutputType }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ggw
-        {
-            public MyServiceClient avwm;
-            public DateTime tdStartdate;
-            public DateTime tdEnddate;
-            public int tnFileType;
-            public int tncopies;
-            public string tcfilename;
-            public string OptionType;
-            public object userState;
 
-            public void avwn()
-            {
+        public void getDosMarginAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
-                state.p_OutputType = string.Empty;
                 try
                 {
-                    if (avwm.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwm.CurrentUserObj).getDosMargin(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, ref state.p_OutputType);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getDosMargin(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, ref p_OutputType);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.getDosMargin(out state.p_OutputType, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType);
+                        mResult = client.getDosMargin(out p_OutputType, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ggw Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-                public string p_OutputType;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avwm.adsy != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getDosMarginCompleted != null)
                     {
-                        this.Request.avwm.adsy(this.Request.avwm, new getDosMarginCompletedEventArgs(new object[] { this.mResult, this.p_OutputType }, this._Exception, false, (object) this.Request.userState));
+                        this.getDosMarginCompleted(this, new getDosMarginCompletedEventArgs(new object[] { mResult, p_OutputType }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ggy
-        {
-            public MyServiceClient avwq;
-            public DateTime ldStartDate;
-            public DateTime ldEndDate;
-            public string tcClientcode;
-            public object userState;
 
-            public void avwr()
-            {
+        public void GetChequeDishonourDetAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string tcClientcode, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
                 try
                 {
-                    if (avwq.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwq.CurrentUserObj).GetChequeDishonourDet(ldStartDate, ldEndDate, tcClientcode);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetChequeDishonourDet(ldStartDate, ldEndDate, tcClientcode);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.GetChequeDishonourDet(ldStartDate, ldEndDate, tcClientcode);
+                        mResult = client.GetChequeDishonourDet(ldStartDate, ldEndDate, tcClientcode);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ggy Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avwq.adsz != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetChequeDishonourDetCompleted != null)
                     {
-                        this.Request.avwq.adsz(this.Request.avwq, new GetChequeDishonourDetCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, (object) this.Request.userState));
+                        this.GetChequeDishonourDetCompleted(this, new GetChequeDishonourDetCompletedEventArgs(new object[] { mResult }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class gha
-        {
-            public MyServiceClient avwu;
-            public DateTime ldStartDate;
-            public DateTime ldEndDate;
-            public string RunDateTime;
-            public int tnNoofCopies;
-            public string Telnofen;
-            public string tcOutputFileName;
-            public string FileName;
-            public string paramuserState;
-            public string OptionName;
-            public object userState;
 
-            public void avwv()
-            {
+        public void getChequeDishonourDosFileAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string RunDateTime, int tnNoofCopies, string Telnofen, string tcOutputFileName, string FileName, string paramuserState, string OptionName, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
                 try
                 {
-                    if (avwu.TwoTier)
+                    if (this.TwoTier)
                     {
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.getChequeDishonourDosFile(ldStartDate, ldEndDate, RunDateTime, tnNoofCopies, Telnofen, tcOutputFileName, FileName, paramuserState, OptionName);
+                        mResult = client.getChequeDishonourDosFile(ldStartDate, ldEndDate, RunDateTime, tnNoofCopies, Telnofen, tcOutputFileName, FileName, paramuserState, OptionName);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.gha Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avwu.adta != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getChequeDishonourDosFileCompleted != null)
                     {
-                        this.Request.avwu.adta(this.Request.avwu, new getChequeDishonourDosFileCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, (object) this.Request.userState));
+                        this.getChequeDishonourDosFileCompleted(this, new getChequeDishonourDosFileCompletedEventArgs(new object[] { mResult }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ghc
-        {
-            public MyServiceClient avwy;
-            public DateTime ldStartDate;
-            public DateTime ldEndDate;
-            public string tcClientcode;
-            public object userState;
 
-            public void avwz()
-            {
+        public void GetVarMarginDetailsAsync(System.DateTime ldStartDate, System.DateTime ldEndDate, string tcClientcode, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
                 try
                 {
-                    if (avwy.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avwy.CurrentUserObj).GetVarMarginDetails(ldStartDate, ldEndDate, tcClientcode);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetVarMarginDetails(ldStartDate, ldEndDate, tcClientcode);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.GetVarMarginDetails(ldStartDate, ldEndDate, tcClientcode);
+                        mResult = client.GetVarMarginDetails(ldStartDate, ldEndDate, tcClientcode);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ghc Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avwy.adtb != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetVarMarginDetailsCompleted != null)
                     {
-                        this.Request.avwy.adtb(this.Request.avwy, new GetVarMarginDetailsCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, (object) this.Request.userState));
+                        this.GetVarMarginDetailsCompleted(this, new GetVarMarginDetailsCompletedEventArgs(new object[] { mResult }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ghe
-        {
-            public MyServiceClient avxc;
-            public DateTime tdTransactiondate;
-            public int tnIncludemarginaccount;
-            public int tnReconciledbalanceonly;
-            public int tnIncludebenmarginaccount;
-            public DateTime tdMarketdate;
-            public string tcClientfilter;
-            public string tcStartclientcode;
-            public string tcEndclientcode;
-            public string tcStartclientname;
-            public string tcEndclientname;
-            public string tcOutput;
-            public DateTime tdSpanDate;
-            public int tnRecomade;
-            public int tnEntireClientDetails;
-            public int tnSegmentactivation;
-            public string tcOperation;
-            public DateTime tdHoldingdate;
-            public int tnIncludebentopoolstk;
-            public DateTime tdBentopoolstartdate;
-            public DateTime tdBentopoolenddate;
-            public int tnFutureflag;
-            public DateTime tdFuturedate;
-            public int tnIgnoreeconfirm;
-            public int tnAngleselection;
-            public int tnExcludesebiexceptional;
-            public int tnDaytodaypledge;
-            public object userState;
 
-            public void avxd()
-            {
+        public void getClientPledgeReportAsync(System.DateTime tdTransactiondate, int tnIncludemarginaccount, int tnReconciledbalanceonly, int tnIncludebenmarginaccount, System.DateTime tdMarketdate, string tcClientfilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcOutput, System.DateTime tdSpanDate, int tnRecomade, int tnEntireClientDetails, int tnSegmentactivation, string tcOperation, System.DateTime tdHoldingdate, int tnIncludebentopoolstk, System.DateTime tdBentopoolstartdate, System.DateTime tdBentopoolenddate, int tnFutureflag, System.DateTime tdFuturedate, int tnIgnoreeconfirm, int tnAngleselection, int tnExcludesebiexceptional, int tnDaytodaypledge, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
+                string tcExportfile = string.Empty;
+                clsZipFile tczipfile = null;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
-                state.tcExportfile = string.Empty;
-                state.tczipfile = null;
                 try
                 {
-                    if (avxc.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxc.CurrentUserObj).getClientPledgeReport(tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcOutput, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, ref state.tcExportfile, ref state.tczipfile, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getClientPledgeReport(tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcOutput, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, ref tcExportfile, ref tczipfile, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.getClientPledgeReport(out state.tcExportfile, out state.tczipfile, tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcOutput, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
+                        mResult = client.getClientPledgeReport(out tcExportfile, out tczipfile, tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcOutput, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ghe Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-                public string tcExportfile;
-                public clsZipFile tczipfile;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avxc.adtc != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getClientPledgeReportCompleted != null)
                     {
-                        this.Request.avxc.adtc(this.Request.avxc, new getClientPledgeReportCompletedEventArgs(new object[] { this.mResult, this.tcExportfile, this.tczipfile }, this._Exception, false, (object) this.Request.userState));
+                        this.getClientPledgeReportCompleted(this, new getClientPledgeReportCompletedEventArgs(new object[] { mResult, tcExportfile, tczipfile }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ghg
-        {
-            public MyServiceClient avxg;
-            public DateTime tdTransactiondate;
-            public int tnIncludemarginaccount;
-            public int tnReconciledbalanceonly;
-            public int tnIncludebenmarginaccount;
-            public DateTime tdMarketdate;
-            public string tcClientfilter;
-            public string tcStartclientcode;
-            public string tcEndclientcode;
-            public string tcStartclientname;
-            public string tcEndclientname;
-            public int tnNoofCopies;
-            public string tcOutput;
-            public string tcOutputFile;
-            public DateTime tdSpanDate;
-            public int tnRecomade;
-            public int tnEntireClientDetails;
-            public int tnSegmentactivation;
-            public string tcOperation;
-            public DateTime tdHoldingdate;
-            public int tnIncludebentopoolstk;
-            public DateTime tdBentopoolstartdate;
-            public DateTime tdBentopoolenddate;
-            public int tnFutureflag;
-            public DateTime tdFuturedate;
-            public int tnIgnoreeconfirm;
-            public int tnAngleselection;
-            public int tnExcludesebiexceptional;
-            public int tnDaytodaypledge;
-            public object userState;
 
-            public void avxh()
-            {
+        public void getClientPledgeDosFileAsync(System.DateTime tdTransactiondate, int tnIncludemarginaccount, int tnReconciledbalanceonly, int tnIncludebenmarginaccount, System.DateTime tdMarketdate, string tcClientfilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, int tnNoofCopies, string tcOutput, string tcOutputFile, System.DateTime tdSpanDate, int tnRecomade, int tnEntireClientDetails, int tnSegmentactivation, string tcOperation, System.DateTime tdHoldingdate, int tnIncludebentopoolstk, System.DateTime tdBentopoolstartdate, System.DateTime tdBentopoolenddate, int tnFutureflag, System.DateTime tdFuturedate, int tnIgnoreeconfirm, int tnAngleselection, int tnExcludesebiexceptional, int tnDaytodaypledge, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
+                string tcExportfile = string.Empty;
+                clsZipFile tczipfile = null;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
-                state.tcExportfile = string.Empty;
-                state.tczipfile = null;
                 try
                 {
-                    if (avxg.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxg.CurrentUserObj).getClientPledgeDosFile(tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tnNoofCopies, tcOutput, tcOutputFile, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, ref state.tcExportfile, ref state.tczipfile, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getClientPledgeDosFile(tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tnNoofCopies, tcOutput, tcOutputFile, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, ref tcExportfile, ref tczipfile, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.getClientPledgeDosFile(out state.tcExportfile, out state.tczipfile, tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tnNoofCopies, tcOutput, tcOutputFile, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
+                        mResult = client.getClientPledgeDosFile(out tcExportfile, out tczipfile, tdTransactiondate, tnIncludemarginaccount, tnReconciledbalanceonly, tnIncludebenmarginaccount, tdMarketdate, tcClientfilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tnNoofCopies, tcOutput, tcOutputFile, tdSpanDate, tnRecomade, tnEntireClientDetails, tnSegmentactivation, tcOperation, tdHoldingdate, tnIncludebentopoolstk, tdBentopoolstartdate, tdBentopoolenddate, tnFutureflag, tdFuturedate, tnIgnoreeconfirm, tnAngleselection, tnExcludesebiexceptional, tnDaytodaypledge);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ghg Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-                public string tcExportfile;
-                public clsZipFile tczipfile;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avxg.adtd != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getClientPledgeDosFileCompleted != null)
                     {
-                        this.Request.avxg.adtd(this.Request.avxg, new getClientPledgeDosFileCompletedEventArgs(new object[] { this.mResult, this.tcExportfile, this.tczipfile }, this._Exception, false, (object) this.Request.userState));
+                        this.getClientPledgeDosFileCompleted(this, new getClientPledgeDosFileCompletedEventArgs(new object[] { mResult, tcExportfile, tczipfile }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ghi
-        {
-            public MyServiceClient avxk;
-            public string tcFilename;
-            public DateTime tdPoadate;
-            public string tcDpid;
-            public string tcTransfercritieria;
-            public DateTime tdExecutiondate;
-            public string CheqSeries;
-            public int tnFileType;
-            public int tncopies;
-            public string tcfilename;
-            public object userState;
 
-            public void avxl()
-            {
+        public void getDospoatomarketinstructionAsync(string tcFilename, System.DateTime tdPoadate, string tcDpid, string tcTransfercritieria, System.DateTime tdExecutiondate, string CheqSeries, int tnFileType, int tncopies, string tcfilename, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
-                state.p_OutputType = string.Empty;
                 try
                 {
-                    if (avxk.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxk.CurrentUserObj).getDospoatomarketinstruction(tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename, ref state.p_OutputType);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getDospoatomarketinstruction(tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename, ref p_OutputType);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.getDospoatomarketinstruction(out state.p_OutputType, tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename);
+                        mResult = client.getDospoatomarketinstruction(out p_OutputType, tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ghi Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-                public string p_OutputType;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avxk.adte != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getDospoatomarketinstructionCompleted != null)
                     {
-                        this.Request.avxk.adte(this.Request.avxk, new getDospoatomarketinstructionCompletedEventArgs(new object[] { this.mResult, this.p_OutputType }, this._Exception, false, (object) this.Request.userState));
+                        this.getDospoatomarketinstructionCompleted(this, new getDospoatomarketinstructionCompletedEventArgs(new object[] { mResult, p_OutputType }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ghk
-        {
-            public MyServiceClient avxo;
-            public string tcdwFilename;
-            public DateTime tdPoadate;
-            public string tcDpid;
-            public string tcDepository;
-            public DateTime tdExecutiondate;
-            public string tcBendpcode;
-            public int tnFileType;
-            public int tncopies;
-            public string tcfilename;
-            public int tnExtraLine;
-            public object userState;
 
-            public void avxp()
-            {
+        public void getDospoatobeninstructionAsync(string tcdwFilename, System.DateTime tdPoadate, string tcDpid, string tcDepository, System.DateTime tdExecutiondate, string tcBendpcode, int tnFileType, int tncopies, string tcfilename, int tnExtraLine, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
-                state.p_OutputType = string.Empty;
                 try
                 {
-                    if (avxo.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxo.CurrentUserObj).getDospoatobeninstruction(tcdwFilename, tdPoadate, tcDpid, tcDepository, tdExecutiondate, tcBendpcode, tnFileType, tncopies, tcfilename, tnExtraLine, ref state.p_OutputType);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getDospoatobeninstruction(tcdwFilename, tdPoadate, tcDpid, tcDepository, tdExecutiondate, tcBendpcode, tnFileType, tncopies, tcfilename, tnExtraLine, ref p_OutputType);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.getDospoatobeninstruction(out state.p_OutputType, tcdwFilename, tdPoadate, tcDpid, tcDepository, tdExecutiondate, tcBendpcode, tnFileType, tncopies, tcfilename, tnExtraLine);
+                        mResult = client.getDospoatobeninstruction(out p_OutputType, tcdwFilename, tdPoadate, tcDpid, tcDepository, tdExecutiondate, tcBendpcode, tnFileType, tncopies, tcfilename, tnExtraLine);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ghk Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-                public string p_OutputType;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avxo.adtf != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getDospoatobeninstructionCompleted != null)
                     {
-                        this.Request.avxo.adtf(this.Request.avxo, new getDospoatobeninstructionCompletedEventArgs(new object[] { this.mResult, this.p_OutputType }, this._Exception, false, (object) this.Request.userState));
+                        this.getDospoatobeninstructionCompleted(this, new getDospoatobeninstructionCompletedEventArgs(new object[] { mResult, p_OutputType }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ghm
-        {
-            public MyServiceClient avxs;
-            public modSMSDetailReportparam vmodSMSDetailReportparam;
-            public object userState;
 
-            public void avxt()
-            {
+        public void SMSDetailsReportAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
-                state.p_OutputType = string.Empty;
                 try
                 {
-                    if (avxs.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxs.CurrentUserObj).SMSDetailsReport(vmodSMSDetailReportparam, ref state.p_OutputType);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).SMSDetailsReport(vmodSMSDetailReportparam, ref p_OutputType);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.SMSDetailsReport(out state.p_OutputType, vmodSMSDetailReportparam);
+                        mResult = client.SMSDetailsReport(out p_OutputType, vmodSMSDetailReportparam);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ghm Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-                public string p_OutputType;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avxs.adtg != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SMSDetailsReportCompleted != null)
                     {
-                        this.Request.avxs.adtg(this.Request.avxs, new SMSDetailsReportCompletedEventArgs(new object[] { this.mResult, this.p_OutputType }, this._Exception, false, (object) this.Request.userState));
+                        this.SMSDetailsReportCompleted(this, new SMSDetailsReportCompletedEventArgs(new object[] { mResult, p_OutputType }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class gho
-        {
-            public MyServiceClient avxw;
-            public ClientBrokerageSlabDetailParamSC mClientBrokerageParam;
-            public object userState;
 
-            public void avxx()
-            {
+        public void getclientbrokslabdtlAsync(Model.ClientBrokerageSlabDetailParamSC mClientBrokerageParam, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
                 try
                 {
-                    if (avxw.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avxw.CurrentUserObj).getclientbrokslabdtl(mClientBrokerageParam);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getclientbrokslabdtl(mClientBrokerageParam);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.getclientbrokslabdtl(mClientBrokerageParam);
+                        mResult = client.getclientbrokslabdtl(mClientBrokerageParam);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.gho Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avxw.adth != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getclientbrokslabdtlCompleted != null)
                     {
-                        this.Request.avxw.adth(this.Request.avxw, new getclientbrokslabdtlCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, (object) this.Request.userState));
+                        this.getclientbrokslabdtlCompleted(this, new getclientbrokslabdtlCompletedEventArgs(new object[] { mResult }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ghq
-        {
-            public MyServiceClient avya;
-            public DelSharesDematCriteria objDelSharesDematCriteria;
-            public object userState;
 
-            public void avyb()
-            {
+        public void GetDelSharesDematNameAsync(Model.DelSharesDematCriteria objDelSharesDematCriteria, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                string mResult = null;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
                 try
                 {
-                    if (avya.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avya.CurrentUserObj).GetDelSharesDematName(objDelSharesDematCriteria);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).GetDelSharesDematName(objDelSharesDematCriteria);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.GetDelSharesDematName(objDelSharesDematCriteria);
+                        mResult = client.GetDelSharesDematName(objDelSharesDematCriteria);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ghq Request;
-                public Exception _Exception;
-                public string mResult;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avya.adti != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetDelSharesDematNameCompleted != null)
                     {
-                        this.Request.avya.adti(this.Request.avya, new GetDelSharesDematNameCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, (object) this.Request.userState));
+                        this.GetDelSharesDematNameCompleted(this, new GetDelSharesDematNameCompletedEventArgs(new object[] { mResult }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ghs
-        {
-            public MyServiceClient avye;
-            public DelSharesDematCriteria objDelSharesDematCriteria;
-            public object userState;
 
-            public void avyf()
-            {
+        public void ExportDelSharesRptAsync(Model.DelSharesDematCriteria objDelSharesDematCriteria, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                string mResult = null;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
                 try
                 {
-                    if (avye.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avye.CurrentUserObj).ExportDelSharesRpt(objDelSharesDematCriteria);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).ExportDelSharesRpt(objDelSharesDematCriteria);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.ExportDelSharesRpt(objDelSharesDematCriteria);
+                        mResult = client.ExportDelSharesRpt(objDelSharesDematCriteria);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ghs Request;
-                public Exception _Exception;
-                public string mResult;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avye.adtj != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ExportDelSharesRptCompleted != null)
                     {
-                        this.Request.avye.adtj(this.Request.avye, new ExportDelSharesRptCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, (object) this.Request.userState));
+                        this.ExportDelSharesRptCompleted(this, new ExportDelSharesRptCompletedEventArgs(new object[] { mResult }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ghu
-        {
-            public MyServiceClient avyi;
-            public ModTurnoverSC _Turnover;
-            public string tcfilename;
-            public int tncopies;
-            public int tnFileType;
-            public string OptionTyp;
-            public object userState;
 
-            public void avyj()
-            {
+        public void getDosClientTurnplusbrokAsync(Model.ModTurnoverSC _Turnover, string tcfilename, int tncopies, int tnFileType, string OptionTyp, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                List<clsZipFile> mResult = null;
+                string p_OutputType = string.Empty;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
-                state.p_OutputType = string.Empty;
                 try
                 {
-                    if (avyi.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avyi.CurrentUserObj).getDosClientTurnplusbrok(_Turnover, tcfilename, tncopies, tnFileType, OptionTyp, ref state.p_OutputType);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getDosClientTurnplusbrok(_Turnover, tcfilename, tncopies, tnFileType, OptionTyp, ref p_OutputType);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.getDosClientTurnplusbrok(out state.p_OutputType, _Turnover, tcfilename, tncopies, tnFileType, OptionTyp);
+                        mResult = client.getDosClientTurnplusbrok(out p_OutputType, _Turnover, tcfilename, tncopies, tnFileType, OptionTyp);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ghu Request;
-                public Exception _Exception;
-                public List<clsZipFile> mResult;
-                public string p_OutputType;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avyi.adtk != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getDosClientTurnplusbrokCompleted != null)
                     {
-                        this.Request.avyi.adtk(this.Request.avyi, new getDosClientTurnplusbrokCompletedEventArgs(new object[] { this.mResult, this.p_OutputType }, this._Exception, false, (object) this.Request.userState));
+                        this.getDosClientTurnplusbrokCompleted(this, new getDosClientTurnplusbrokCompletedEventArgs(new object[] { mResult, p_OutputType }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed class ghw
-        {
-            public MyServiceClient avym;
-            public int tnEntireexchange;
-            public string tcExchangecode;
-            public int tnEntirebooktype;
-            public string tcBooktypecode;
-            public int tnStartsettlement;
-            public int tnEndsettlement;
-            public DateTime tdStartdate;
-            public DateTime tdEnddate;
-            public DateTime tdPrevstartdate;
-            public DateTime tdPrevenddate;
-            public int tnIgnorefirmnumber;
-            public int tnAngleselection;
-            public int tnDatasessionid;
-            public string tcDbfalias;
-            public string tcMainstring;
-            public string tcSubstring;
-            public string tcSaudatype;
-            public string tcMethodofdisplay;
-            public int tnDeductSubbrokerage;
-            public int tnPreviousyear;
-            public string tcFirmFilter;
-            public int tnFileType;
-            public int tncopies;
-            public string tcfilename;
-            public int OrderBy;
-            public object userState;
 
-            public void avyn()
-            {
+        public void getdosbrokdatecompareAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPrevstartdate, System.DateTime tdPrevenddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string tcSaudatype, string tcMethodofdisplay, int tnDeductSubbrokerage, int tnPreviousyear, string tcFirmFilter, int tnFileType, int tncopies, string tcfilename, int OrderBy, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Exception _Exception = null;
+                clsZipFile mResult = null;
+                string p_OutputType = string.Empty;
                 MyServiceClient client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
-                state.p_OutputType = string.Empty;
                 try
                 {
-                    if (avym.TwoTier)
+                    if (this.TwoTier)
                     {
-                        state.mResult = new SolvoRa.Report.ReportService.MyService(avym.CurrentUserObj).getdosbrokdatecompare(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter, tnFileType, tncopies, tcfilename, OrderBy, ref state.p_OutputType);
+                        mResult = new SolvoRa.Report.ReportService.MyService(this.CurrentUserObj).getdosbrokdatecompare(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter, tnFileType, tncopies, tcfilename, OrderBy, ref p_OutputType);
                     }
                     else
                     {
                         client = ServiceFactory.CreateMyReportsClient();
-                        state.mResult = client.getdosbrokdatecompare(out state.p_OutputType, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter, tnFileType, tncopies, tcfilename, OrderBy);
+                        mResult = client.getdosbrokdatecompare(out p_OutputType, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tdPrevstartdate, tdPrevenddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcDbfalias, tcMainstring, tcSubstring, tcSaudatype, tcMethodofdisplay, tnDeductSubbrokerage, tnPreviousyear, tcFirmFilter, tnFileType, tncopies, tcfilename, OrderBy);
                     }
                 }
                 catch (Exception ex)
                 {
-                    state._Exception = ex;
+                    _Exception = ex;
                 }
-                Application.Current.Dispatcher.BeginInvoke(new Action(state.RaiseCompleted));
-            }
-
-            private sealed class CompletionState
-            {
-                public MyServiceClient.ghw Request;
-                public Exception _Exception;
-                public clsZipFile mResult;
-                public string p_OutputType;
-
-                public void RaiseCompleted()
-                {
-                    if (this.Request.avym.adtl != null)
+                Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getdosbrokdatecompareCompleted != null)
                     {
-                        this.Request.avym.adtl(this.Request.avym, new getdosbrokdatecompareCompletedEventArgs(new object[] { this.mResult, this.p_OutputType }, this._Exception, false, (object) this.Request.userState));
+                        this.getdosbrokdatecompareCompleted(this, new getdosbrokdatecompareCompletedEventArgs(new object[] { mResult, p_OutputType }, _Exception, false, (object) userState));
                     }
-                }
-            }
+                }));
+            });
         }
 
-        private sealed partial class ghy
-        {
-            public MyServiceClient avyq;
-            public RunningBalanceCriteria objRunningBalanceCriteria;
-            public object userState;
-        }
     }
 }

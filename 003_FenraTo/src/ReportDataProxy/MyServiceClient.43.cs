@@ -3,7 +3,7 @@ using TalteTra;
 using Model;
 using FenraTo.ServiceProxy;
 using System.ServiceModel;
-using ServiceFactory = TalteTra.ServiceFactory;
+using ServiceFactory = FenraTo.ServiceFactory;
 
 
 namespace FenraTo.ReportDataProxy

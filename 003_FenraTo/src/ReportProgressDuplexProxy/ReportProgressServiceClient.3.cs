@@ -10,26 +10,7 @@ namespace FenraTo.ReportProgressDuplexProxy {
         public event System.EventHandler<getVelvoroLettersCompletedEventArgs> getVelvoroLettersCompleted;
 
         /// <remarks/>
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> DuplexMethodCompleted {
-            add {
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> current = this.agix;
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> previous;
-                do {
-                    previous = current;
-                    System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> combined = ((System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
-                    current = System.Threading.Interlocked.CompareExchange(ref this.agix, combined, previous);
-                } while ((current != previous));
-            }
-            remove {
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> current = this.agix;
-                System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> previous;
-                do {
-                    previous = current;
-                    System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> reduced = ((System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
-                    current = System.Threading.Interlocked.CompareExchange(ref this.agix, reduced, previous);
-                } while ((current != previous));
-            }
-        }
+        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> DuplexMethodCompleted;
 
         public void getCashSegmentDetailsPDF(string tcClientFile, int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireClients, string tnReportOutput, bool IncludeCharges, int tnExcludeOptionsbf, string tcSpecialMessage) {
             base.Channel.getCashSegmentDetailsPDF(tcClientFile, tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, EntireClients, tnReportOutput, IncludeCharges, tnExcludeOptionsbf, tcSpecialMessage);

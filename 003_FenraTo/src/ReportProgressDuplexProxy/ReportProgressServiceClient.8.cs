@@ -8,16 +8,16 @@ namespace FenraTo.ReportProgressDuplexProxy
     {
         /// <summary>
         /// Posted back through the synchronization context captured when the call began. With no
-        /// agix handler attached, the result is dropped.
+        /// DuplexMethodCompleted handler attached, the result is dropped.
         /// </summary>
         private void OnDuplexMethodCompleted(object state)
         {
-            if (this.agix != null)
+            if (this.DuplexMethodCompleted != null)
             {
                 InvokeAsyncCompletedEventArgs completedArgs = (InvokeAsyncCompletedEventArgs)state;
                 // Forwards only the error, the cancel flag and the user state. Any result values
                 // are not passed on.
-                this.agix(this, new AsyncCompletedEventArgs(completedArgs.Error, completedArgs.Cancelled, completedArgs.UserState));
+                this.DuplexMethodCompleted(this, new AsyncCompletedEventArgs(completedArgs.Error, completedArgs.Cancelled, completedArgs.UserState));
             }
         }
 

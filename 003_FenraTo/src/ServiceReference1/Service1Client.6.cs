@@ -2,59 +2,7 @@
 
 namespace FenraTo.ServiceReference1 {
     public partial class Service1Client : System.ServiceModel.ClientBase<FenraTo.ServiceReference1.Service1>, FenraTo.ServiceReference1.Service1 {
-        public void getSettlementmasterAsync(int tnDatasessionid, int tnAngleselection, string tcDatacriteria, string p_UserName, string p_Password, string tcDatastring, string tcFirmnumber, string tcFinancialyear, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string p_Error, object userState = null) {
-            Service1Client __service1ClientClient = this;
-            System.Threading.Tasks.Task.Factory.StartNew(async delegate () {
-                System.Exception _Exception = null;
-                object[] results = null;
-                string[] loSettlement = { };
-                try {
-                    FenraTo.ServiceReference1.Service1 inst;
-                    if (__service1ClientClient.TwoTier) {
-                        inst = new BLL.bllService1(__service1ClientClient.CurrentUserObj);
-                        results = inst.getSettlementmaster(tnDatasessionid, tnAngleselection, tcDatacriteria, p_UserName, p_Password, tcDatastring, tcFirmnumber, tcFinancialyear, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, ref p_Error, loSettlement);
-                    }
-                    else {
-                        FenraTo.ServiceReference1.Service1Client cl = ServiceFactory.CreateService1Client();
-                        results = await cl.getSettlementmasterAsync(tnDatasessionid, tnAngleselection, tcDatacriteria, p_UserName, p_Password, tcDatastring, tcFirmnumber, tcFinancialyear, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, p_Error);
-                    }
-                    loSettlement = ((string[])(results[0]));
-                } catch (System.Exception e1) {
-                    _Exception = e1;
-                }
 
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate () {
-                    getSettlementmasterCompleted?.Invoke(__service1ClientClient, new FenraTo.ServiceReference1.getSettlementmasterCompletedEventArgs(results, _Exception, false, userState));
-                }));
-            });
-        }
-
-        public void getsetupparametersAsync(int tnDatasessionid, int tnAngleselection, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState = null) {
-            Service1Client __service1ClientClient = this;
-            System.Threading.Tasks.Task.Factory.StartNew(async delegate () {
-                System.Exception _Exception = null;
-                object[] results = null;
-                string[] loSystemsetup = { };
-                try {
-                    FenraTo.ServiceReference1.Service1 inst;
-                    if (__service1ClientClient.TwoTier) {
-                        inst = new BLL.bllService1(__service1ClientClient.CurrentUserObj);
-                        results = inst.getsetupparameters(tnDatasessionid, tnAngleselection, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, ref p_Error, loSystemsetup);
-                    }
-                    else {
-                        FenraTo.ServiceReference1.Service1Client cl = ServiceFactory.CreateService1Client();
-                        results = await cl.getsetupparametersAsync(tnDatasessionid, tnAngleselection, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, p_Error);
-                    }
-                    loSystemsetup = ((string[])(results[0]));
-                } catch (System.Exception e1) {
-                    _Exception = e1;
-                }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate () {
-                    getsetupparametersCompleted?.Invoke(__service1ClientClient, new FenraTo.ServiceReference1.getsetupparametersCompletedEventArgs(results, _Exception, false, userState));
-                }));
-            });
-        }
 
         public void getFirmRightsAsync(int tnTransactiontype, string tcTransactioncriteria, string p_UserName, string p_Password, string p_Datastring, string p_Error, object userState = null) {
             Service1Client __service1ClientClient = this;
@@ -89,77 +37,8 @@ namespace FenraTo.ServiceReference1 {
             });
         }
 
-        public void LD_SetJob_CollAsync(System.Collections.Generic.List<string> tcJobName, System.Collections.Generic.List<string> tcJobUrl, System.Collections.Generic.List<string> tcStartDate, System.Collections.Generic.List<string> tcHour, System.Collections.Generic.List<string> tcMinuts, System.Collections.Generic.List<string> tcUserid, System.Collections.Generic.List<string> tcUserpass, System.Collections.Generic.List<string> tcDatastring, System.Collections.Generic.List<string> Freq, object userState = null) {
-            Service1Client __service1ClientClient = this;
-            System.Threading.Tasks.Task.Factory.StartNew(async delegate () {
-                System.Exception _Exception = null;
-                object[] results = null;
-                System.Collections.Generic.List<string> tboolinsert = default(System.Collections.Generic.List<string>);
-                try {
-                    FenraTo.ServiceReference1.Service1 inst;
-                    if (__service1ClientClient.TwoTier) {
-                        inst = new BLL.bllService1(__service1ClientClient.CurrentUserObj);
-                        results = inst.LD_SetJob_Coll(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq, out tboolinsert);
-                    }
-                    else {
-                        FenraTo.ServiceReference1.Service1Client cl = ServiceFactory.CreateService1Client();
-                        results = await cl.LD_SetJob_CollAsync(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq);
-                    }
-                    tboolinsert = ((System.Collections.Generic.List<string>)(results[0]));
-                } catch (System.Exception e1) {
-                    _Exception = e1;
-                }
 
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate () {
-                    LD_SetJob_CollCompleted?.Invoke(__service1ClientClient, new FenraTo.ServiceReference1.LD_SetJob_CollCompletedEventArgs(results, _Exception, false, userState));
-                }));
-            });
-        }
 
-        public void LD_SetJobAsync(string tcJobName, string tcJobUrl, string tcStartDate, string tcHour, string tcMinuts, string tcUserid, string tcUserpass, string tcDatastring, string Freq, object userState = null) {
-            Service1Client __service1ClientClient = this;
-            System.Threading.Tasks.Task.Factory.StartNew(async delegate () {
-                System.Exception _Exception = null;
-                object[] results = null;
-                System.Collections.Generic.List<string> tboolinsert = default(System.Collections.Generic.List<string>);
-                try {
-                    FenraTo.ServiceReference1.Service1 inst;
-                    if (__service1ClientClient.TwoTier) {
-                        inst = new BLL.bllService1(__service1ClientClient.CurrentUserObj);
-                        results = inst.LD_SetJob(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq, out tboolinsert);
-                    }
-                    else {
-                        FenraTo.ServiceReference1.Service1Client cl = ServiceFactory.CreateService1Client();
-                        results = await cl.LD_SetJobAsync(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq);
-                    }
-                    tboolinsert = ((System.Collections.Generic.List<string>)(results[0]));
-                } catch (System.Exception e1) {
-                    _Exception = e1;
-                }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate () {
-                    LD_SetJobCompleted?.Invoke(__service1ClientClient, new FenraTo.ServiceReference1.LD_SetJobCompletedEventArgs(results, _Exception, false, userState));
-                }));
-            });
-        }
-
-        public void GetDateAsync(System.DateTime tdTransactiondate, object userState = null) {
-            Service1Client __service1ClientClient = this;
-            System.Threading.Tasks.Task.Factory.StartNew(async delegate () {
-                System.Exception _Exception = null;
-                System.DateTime mResult = default(System.DateTime);
-                try {
-                    mResult = await base.Channel.GetDateAsync(tdTransactiondate);
-                } catch (System.Exception e1) {
-                    _Exception = e1;
-                }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(delegate () {
-                    GetDateCompleted?.Invoke(__service1ClientClient, new FenraTo.ServiceReference1.GetDateCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
-                }));
-            });
-        }
 
         public void LD_PSGLInterface_2Async(string p_Str, string tcFinancialyear, string srvSendEmailDet, string p_Error, object userState = null) {
             Service1Client __service1ClientClient = this;

@@ -4,347 +4,184 @@ namespace FenraTo.ServiceReference1 {
     
     public partial class Service1Client : System.ServiceModel.ClientBase<FenraTo.ServiceReference1.Service1>, FenraTo.ServiceReference1.Service1 {
         
-        private sealed partial class gos {
-            
-            public void Execute() {
+
+        public void LD_AutoSchedulerAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartvallan, int tnEndvallan, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmnumber, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientmasterfilter, int tnIgnoreExtra, string tcDatastring, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnAmount, string tcDbfalias, int tnEntiredate, int tnEntirebranch, string tcBranchcode, string tcSegment, System.DateTime tdTodaydate, int tnSebiturnover, int tnAdjustrefund, string cLDParam1, string cLDParam2, string tcRkDataString, System.DateTime tdAsOnDate, string tcExchange, bool tbTradeOnsameTerm, string tcLocalOutPutDirectory, string tcCalledFrom, string tcRkBranchCode, string tcComputerName, string tcQuerySelection, bool tbTurnOnStrkPrice, bool tbEntireExchange, string tcScripCode, string tcSegmentType, string tcExpiryDate, string tcStrikePrice, string tcOptionType, string tcUserid, string tcUserpass, string tcFinancialyear, string tcOptionName, string tcOperationType, string tcFilePath, int tnCommodity, string tcStockOutputFilename, string tcPositionfile, int tnProductcontrol, int tnEntirecompanies, System.DateTime tdPoadate, bool tlMarginacrosscompanies, bool tlPoastockacrosscompanies, int tnListboxitem, string tcSelectedFirmnumber, bool tlIgnoreprodr, string tcExportdatafor, int tnIgnoresales, int tnVarmargin, int tnDealermaster, int tnDealerFrontendcode, string tcVersioncontrol, int tnRegionsorting, int tnEntirestock, int tnTodelbenefit, int tnHaircut, int tnProductwise, int tnchkPoa, string tcExchOperation, string tcBooktype, string tcGroupcode, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, int tnBalancemargin, int tnProductgroup, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, string P_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 Service1Client client;
                 // Each run gets its own state object, so result, exception and request travel
                 // together to the dispatcher callback. Nothing is shared between concurrent runs
                 // of the same request type.
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
                 try {
                     // TwoTier picks where the work runs: in this process through the BLL layer, or
                     // in the remote service through a newly created client. Both branches take the
                     // same arguments in the same order and store their result in the same field,
                     // so handlers cannot tell which path ran.
-                    if (this.awme.TwoTier) {
+                    if (this.TwoTier) {
                         // P_Error is passed by ref straight from this request object. Raise later
                         // reads it from here, not from the state, so any value the callee wrote
                         // before throwing is reported together with the exception.
-                        state.mResult = new BLL.bllService1(this.awme.CurrentUserObj).LD_AutoScheduler(this.tnEntireexchange, this.tcExchangecode, this.tnEntirebooktype, this.tcBooktypecode, this.tnStartvallan, this.tnEndvallan, this.tdStartdate, this.tdEnddate, this.tcFirmnumber, this.tnIgnorefirmnumber, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcMainstring, this.tcSubstring, this.tnIgnoreexchange, this.tchavingfilter, this.tcTransactiontype, this.tlIgnorebroughtforward, this.tcClientmasterfilter, this.tnIgnoreExtra, this.tcDatastring, this.tdTransactiondate, this.tcDatacriteria, this.tnTotaldays1, this.tnTotaldays2, this.tnTotaldays3, this.tnTotaldays4, this.tnTotaldays5, this.tnTotaldays6, this.tnAmount, this.tcDbfalias, this.tnEntiredate, this.tnEntirebranch, this.tcBranchcode, this.tcSegment, this.tdTodaydate, this.tnSebiturnover, this.tnAdjustrefund, this.cLDParam1, this.cLDParam2, this.tcRkDataString, this.tdAsOnDate, this.tcExchange, this.tbTradeOnsameTerm, this.tcLocalOutPutDirectory, this.tcCalledFrom, this.tcRkBranchCode, this.tcComputerName, this.tcQuerySelection, this.tbTurnOnStrkPrice, this.tbEntireExchange, this.tcScripCode, this.tcSegmentType, this.tcExpiryDate, this.tcStrikePrice, this.tcOptionType, this.tcUserid, this.tcUserpass, this.tcFinancialyear, this.tcOptionName, this.tcOperationType, this.tcFilePath, this.tnCommodity, this.tcStockOutputFilename, this.tcPositionfile, this.tnProductcontrol, this.tnEntirecompanies, this.tdPoadate, this.tlMarginacrosscompanies, this.tlPoastockacrosscompanies, this.tnListboxitem, this.tcSelectedFirmnumber, this.tlIgnoreprodr, this.tcExportdatafor, this.tnIgnoresales, this.tnVarmargin, this.tnDealermaster, this.tnDealerFrontendcode, this.tcVersioncontrol, this.tnRegionsorting, this.tnEntirestock, this.tnTodelbenefit, this.tnHaircut, this.tnProductwise, this.tnchkPoa, this.tcExchOperation, this.tcBooktype, this.tcGroupcode, this.tnlosspercentage, this.tnProfitpercentage, this.tnExcludevb, this.tdCashpayindate, this.tdFopayindate, this.tlCategoryclient, this.tnIgnorespan, this.tnClearbalance, this.tnOssalesper, this.tnClearStocks, this.tcFirmFilter, this.tcExchangeFilter, this.tnBalancemargin, this.tnProductgroup, this.tdSpandate, this.tnIgnorePoabenefitflag, ref this.P_Error);
+                        mResult = new BLL.bllService1(this.CurrentUserObj).LD_AutoScheduler(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, tdStartdate, tdEnddate, tcFirmnumber, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientmasterfilter, tnIgnoreExtra, tcDatastring, tdTransactiondate, tcDatacriteria, tnTotaldays1, tnTotaldays2, tnTotaldays3, tnTotaldays4, tnTotaldays5, tnTotaldays6, tnAmount, tcDbfalias, tnEntiredate, tnEntirebranch, tcBranchcode, tcSegment, tdTodaydate, tnSebiturnover, tnAdjustrefund, cLDParam1, cLDParam2, tcRkDataString, tdAsOnDate, tcExchange, tbTradeOnsameTerm, tcLocalOutPutDirectory, tcCalledFrom, tcRkBranchCode, tcComputerName, tcQuerySelection, tbTurnOnStrkPrice, tbEntireExchange, tcScripCode, tcSegmentType, tcExpiryDate, tcStrikePrice, tcOptionType, tcUserid, tcUserpass, tcFinancialyear, tcOptionName, tcOperationType, tcFilePath, tnCommodity, tcStockOutputFilename, tcPositionfile, tnProductcontrol, tnEntirecompanies, tdPoadate, tlMarginacrosscompanies, tlPoastockacrosscompanies, tnListboxitem, tcSelectedFirmnumber, tlIgnoreprodr, tcExportdatafor, tnIgnoresales, tnVarmargin, tnDealermaster, tnDealerFrontendcode, tcVersioncontrol, tnRegionsorting, tnEntirestock, tnTodelbenefit, tnHaircut, tnProductwise, tnchkPoa, tcExchOperation, tcBooktype, tcGroupcode, tnlosspercentage, tnProfitpercentage, tnExcludevb, tdCashpayindate, tdFopayindate, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tnBalancemargin, tnProductgroup, tdSpandate, tnIgnorePoabenefitflag, ref P_Error);
                     }
                     else {
                         client = ServiceFactory.CreateService1Client();
-                        state.mResult = client.LD_AutoScheduler(this.tnEntireexchange, this.tcExchangecode, this.tnEntirebooktype, this.tcBooktypecode, this.tnStartvallan, this.tnEndvallan, this.tdStartdate, this.tdEnddate, this.tcFirmnumber, this.tnIgnorefirmnumber, this.tnAngleselection, this.tnDatasessionid, this.tcBackend, this.tcMainstring, this.tcSubstring, this.tnIgnoreexchange, this.tchavingfilter, this.tcTransactiontype, this.tlIgnorebroughtforward, this.tcClientmasterfilter, this.tnIgnoreExtra, this.tcDatastring, this.tdTransactiondate, this.tcDatacriteria, this.tnTotaldays1, this.tnTotaldays2, this.tnTotaldays3, this.tnTotaldays4, this.tnTotaldays5, this.tnTotaldays6, this.tnAmount, this.tcDbfalias, this.tnEntiredate, this.tnEntirebranch, this.tcBranchcode, this.tcSegment, this.tdTodaydate, this.tnSebiturnover, this.tnAdjustrefund, this.cLDParam1, this.cLDParam2, this.tcRkDataString, this.tdAsOnDate, this.tcExchange, this.tbTradeOnsameTerm, this.tcLocalOutPutDirectory, this.tcCalledFrom, this.tcRkBranchCode, this.tcComputerName, this.tcQuerySelection, this.tbTurnOnStrkPrice, this.tbEntireExchange, this.tcScripCode, this.tcSegmentType, this.tcExpiryDate, this.tcStrikePrice, this.tcOptionType, this.tcUserid, this.tcUserpass, this.tcFinancialyear, this.tcOptionName, this.tcOperationType, this.tcFilePath, this.tnCommodity, this.tcStockOutputFilename, this.tcPositionfile, this.tnProductcontrol, this.tnEntirecompanies, this.tdPoadate, this.tlMarginacrosscompanies, this.tlPoastockacrosscompanies, this.tnListboxitem, this.tcSelectedFirmnumber, this.tlIgnoreprodr, this.tcExportdatafor, this.tnIgnoresales, this.tnVarmargin, this.tnDealermaster, this.tnDealerFrontendcode, this.tcVersioncontrol, this.tnRegionsorting, this.tnEntirestock, this.tnTodelbenefit, this.tnHaircut, this.tnProductwise, this.tnchkPoa, this.tcExchOperation, this.tcBooktype, this.tcGroupcode, this.tnlosspercentage, this.tnProfitpercentage, this.tnExcludevb, this.tdCashpayindate, this.tdFopayindate, this.tlCategoryclient, this.tnIgnorespan, this.tnClearbalance, this.tnOssalesper, this.tnClearStocks, this.tcFirmFilter, this.tcExchangeFilter, this.tnBalancemargin, this.tnProductgroup, this.tdSpandate, this.tnIgnorePoabenefitflag, ref this.P_Error);
+                        mResult = client.LD_AutoScheduler(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, tdStartdate, tdEnddate, tcFirmnumber, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientmasterfilter, tnIgnoreExtra, tcDatastring, tdTransactiondate, tcDatacriteria, tnTotaldays1, tnTotaldays2, tnTotaldays3, tnTotaldays4, tnTotaldays5, tnTotaldays6, tnAmount, tcDbfalias, tnEntiredate, tnEntirebranch, tcBranchcode, tcSegment, tdTodaydate, tnSebiturnover, tnAdjustrefund, cLDParam1, cLDParam2, tcRkDataString, tdAsOnDate, tcExchange, tbTradeOnsameTerm, tcLocalOutPutDirectory, tcCalledFrom, tcRkBranchCode, tcComputerName, tcQuerySelection, tbTurnOnStrkPrice, tbEntireExchange, tcScripCode, tcSegmentType, tcExpiryDate, tcStrikePrice, tcOptionType, tcUserid, tcUserpass, tcFinancialyear, tcOptionName, tcOperationType, tcFilePath, tnCommodity, tcStockOutputFilename, tcPositionfile, tnProductcontrol, tnEntirecompanies, tdPoadate, tlMarginacrosscompanies, tlPoastockacrosscompanies, tnListboxitem, tcSelectedFirmnumber, tlIgnoreprodr, tcExportdatafor, tnIgnoresales, tnVarmargin, tnDealermaster, tnDealerFrontendcode, tcVersioncontrol, tnRegionsorting, tnEntirestock, tnTodelbenefit, tnHaircut, tnProductwise, tnchkPoa, tcExchOperation, tcBooktype, tcGroupcode, tnlosspercentage, tnProfitpercentage, tnExcludevb, tdCashpayindate, tdFopayindate, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, tcFirmFilter, tcExchangeFilter, tnBalancemargin, tnProductgroup, tdSpandate, tnIgnorePoabenefitflag, ref P_Error);
                     }
                 }
                 catch (System.Exception e) {
                     // The exception is caught rather than rethrown, so the failure reaches the
                     // caller only through the event args. Reading Result on those args then
                     // rethrows it through RaiseExceptionIfNecessary.
-                    state._Exception = e;
+                    _Exception = e;
                 }
                 // The result is always posted to the WPF dispatcher, whether the call succeeded or
                 // threw, so the completion handler runs on the UI thread. This needs
                 // Application.Current to be set: a null there throws on this worker thread,
                 // outside the try, and no completion is raised.
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(state.Raise));
-            }
-            
-            /// <summary>
-            /// This holds the outcome of one run and carries it from the worker thread to the UI
-            /// thread.
-            /// </summary>
-            internal sealed class CompletionState {
-                public Service1Client.gos Request;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-                
-                public CompletionState() {
-                }
-                
-                /// <summary>
-                /// Raise runs on the UI thread. If no handler is attached when it runs, the result
-                /// is dropped without any notice.
-                /// </summary>
-                public void Raise() {
-                    if (this.Request.awme.adyg != null) {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.LD_AutoSchedulerCompleted != null) {
                         // The results array order must match what the event args class reads:
                         // index 0 is the returned object and index 1 is the error text. The
                         // cancelled flag is always false, because this path has no way to cancel.
-                        this.Request.awme.adyg.Invoke(this.Request.awme, new LD_AutoSchedulerCompletedEventArgs(new object[] {
-                                    this.mResult,
-                                    this.Request.P_Error}, this._Exception, false, this.Request.userState));
+                        this.LD_AutoSchedulerCompleted.Invoke(this, new LD_AutoSchedulerCompletedEventArgs(new object[] {
+                                    mResult,
+                                    P_Error}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
         
-        private sealed class GetCorrectDateRequest {
-            public Service1Client Owner;
-            public System.DateTime p_tdTransactiondate;
-            public string tcFirmnumber;
-            public string tcDatastring;
-            public string tcUserid;
-            public string tcUserpass;
-            public string tcFinancialyear;
-            public object userState;
-            
-            public GetCorrectDateRequest() {
-            }
-            
-            /// <summary>
-            /// This runs the date lookup through the same in-process or remote branch as the other
-            /// requests and reports the outcome on the UI thread.
-            /// </summary>
-            public void Execute() {
+
+        public void GetCorrectDateAsync(System.DateTime p_tdTransactiondate, string tcFirmnumber, string tcDatastring, string tcUserid, string tcUserpass, string tcFinancialyear, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                System.DateTime mResult = default(System.DateTime);
                 Service1Client client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
                 // A DateTime cannot be null, so a failed call reports DateTime.MinValue together
                 // with the exception. Handlers should check Error before they use the date.
-                state.mResult = default(System.DateTime);
                 try {
-                    if (this.Owner.TwoTier) {
-                        state.mResult = new BLL.bllService1(this.Owner.CurrentUserObj).GetCorrectDate(this.p_tdTransactiondate, this.tcFirmnumber, this.tcDatastring, this.tcUserid, this.tcUserpass, this.tcFinancialyear);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllService1(this.CurrentUserObj).GetCorrectDate(p_tdTransactiondate, tcFirmnumber, tcDatastring, tcUserid, tcUserpass, tcFinancialyear);
                     }
                     else {
                         client = ServiceFactory.CreateService1Client();
-                        state.mResult = client.GetCorrectDate(this.p_tdTransactiondate, this.tcFirmnumber, this.tcDatastring, this.tcUserid, this.tcUserpass, this.tcFinancialyear);
+                        mResult = client.GetCorrectDate(p_tdTransactiondate, tcFirmnumber, tcDatastring, tcUserid, tcUserpass, tcFinancialyear);
                     }
                 }
                 catch (System.Exception e) {
-                    state._Exception = e;
+                    _Exception = e;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(state.Raise));
-            }
-            
-            internal sealed class CompletionState {
-                public Service1Client.GetCorrectDateRequest Request;
-                public System.Exception _Exception;
-                public System.DateTime mResult;
-                
-                public CompletionState() {
-                }
-                
-                public void Raise() {
-                    if (this.Request.Owner.adyh != null) {
-                        this.Request.Owner.adyh.Invoke(this.Request.Owner, new GetCorrectDateCompletedEventArgs(new object[] {
-                                    this.mResult}, this._Exception, false, this.Request.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCorrectDateCompleted != null) {
+                        this.GetCorrectDateCompleted.Invoke(this, new GetCorrectDateCompletedEventArgs(new object[] {
+                                    mResult}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
         
-        private sealed class DebtCrdtSaveRequest {
-            public Service1Client Owner;
-            public string p_Str;
-            public string tcFirmnumber;
-            public string tcDatastring;
-            public string tcUserid;
-            public string tcUserpass;
-            public string tcFinancialyear;
-            public string p_Error;
-            public object userState;
-            
-            public DebtCrdtSaveRequest() {
-            }
-            
-            /// <summary>
-            /// The save call writes its error text back into p_Error on this request. Raise reads
-            /// that field after the call, not a copy taken when the call began.
-            /// </summary>
-            public void Execute() {
+
+        public void LD_DebtCrdtSaveAsync(string p_Str, string tcFirmnumber, string tcDatastring, string tcUserid, string tcUserpass, string tcFinancialyear, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                string mResult = null;
                 Service1Client client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
                 // If the call throws, this stays null, so the event reports a null result with the
                 // exception.
-                state.mResult = null;
                 try {
-                    if (this.Owner.TwoTier) {
-                        state.mResult = new BLL.bllService1(this.Owner.CurrentUserObj).LD_DebtCrdtSave(this.p_Str, this.tcFirmnumber, this.tcDatastring, this.tcUserid, this.tcUserpass, this.tcFinancialyear, ref this.p_Error);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllService1(this.CurrentUserObj).LD_DebtCrdtSave(p_Str, tcFirmnumber, tcDatastring, tcUserid, tcUserpass, tcFinancialyear, ref p_Error);
                     }
                     else {
                         client = ServiceFactory.CreateService1Client();
-                        state.mResult = client.LD_DebtCrdtSave(this.p_Str, this.tcFirmnumber, this.tcDatastring, this.tcUserid, this.tcUserpass, this.tcFinancialyear, ref this.p_Error);
+                        mResult = client.LD_DebtCrdtSave(p_Str, tcFirmnumber, tcDatastring, tcUserid, tcUserpass, tcFinancialyear, ref p_Error);
                     }
                 }
                 catch (System.Exception e) {
-                    state._Exception = e;
+                    _Exception = e;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(state.Raise));
-            }
-            
-            internal sealed class CompletionState {
-                public Service1Client.DebtCrdtSaveRequest Request;
-                public System.Exception _Exception;
-                public string mResult;
-                
-                public CompletionState() {
-                }
-                
-                public void Raise() {
-                    if (this.Request.Owner.adyi != null) {
-                        this.Request.Owner.adyi.Invoke(this.Request.Owner, new LD_DebtCrdtSaveCompletedEventArgs(new object[] {
-                                    this.mResult,
-                                    this.Request.p_Error}, this._Exception, false, this.Request.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.LD_DebtCrdtSaveCompleted != null) {
+                        this.LD_DebtCrdtSaveCompleted.Invoke(this, new LD_DebtCrdtSaveCompletedEventArgs(new object[] {
+                                    mResult,
+                                    p_Error}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
         
-        private sealed class SettlementmasterRequest {
-            public Service1Client Owner;
-            public int tnDatasessionid;
-            public int tnAngleselection;
-            public string tcDatacriteria;
-            public string p_UserName;
-            public string p_Password;
-            public string tcDatastring;
-            public string tcFirmnumber;
-            public string tcFinancialyear;
-            public string tcExchangecode;
-            public string tcBooktypecode;
-            public int tnSettlement;
-            public System.DateTime tdTransactiondate;
-            public string p_Error;
-            public object userState;
-            
-            public SettlementmasterRequest() {
-            }
-            
-            /// <summary>
-            /// The settlement lookup returns a clsZipFile. That object and p_Error are reported
-            /// together, in that order.
-            /// </summary>
-            public void Execute() {
+
+        public void getSettlementmasterAsync(int tnDatasessionid, int tnAngleselection, string tcDatacriteria, string p_UserName, string p_Password, string tcDatastring, string tcFirmnumber, string tcFinancialyear, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 Service1Client client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
                 try {
-                    if (this.Owner.TwoTier) {
-                        state.mResult = new BLL.bllService1(this.Owner.CurrentUserObj).getSettlementmaster(this.tnDatasessionid, this.tnAngleselection, this.tcDatacriteria, this.p_UserName, this.p_Password, this.tcDatastring, this.tcFirmnumber, this.tcFinancialyear, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, ref this.p_Error);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllService1(this.CurrentUserObj).getSettlementmaster(tnDatasessionid, tnAngleselection, tcDatacriteria, p_UserName, p_Password, tcDatastring, tcFirmnumber, tcFinancialyear, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, ref p_Error);
                     }
                     else {
                         client = ServiceFactory.CreateService1Client();
-                        state.mResult = client.getSettlementmaster(this.tnDatasessionid, this.tnAngleselection, this.tcDatacriteria, this.p_UserName, this.p_Password, this.tcDatastring, this.tcFirmnumber, this.tcFinancialyear, this.tcExchangecode, this.tcBooktypecode, this.tnSettlement, this.tdTransactiondate, ref this.p_Error);
+                        mResult = client.getSettlementmaster(tnDatasessionid, tnAngleselection, tcDatacriteria, p_UserName, p_Password, tcDatastring, tcFirmnumber, tcFinancialyear, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, ref p_Error);
                     }
                 }
                 catch (System.Exception e) {
-                    state._Exception = e;
+                    _Exception = e;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(state.Raise));
-            }
-            
-            internal sealed class CompletionState {
-                public Service1Client.SettlementmasterRequest Request;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-                
-                public CompletionState() {
-                }
-                
-                public void Raise() {
-                    if (this.Request.Owner.adyj != null) {
-                        this.Request.Owner.adyj.Invoke(this.Request.Owner, new getSettlementmasterCompletedEventArgs(new object[] {
-                                    this.mResult,
-                                    this.Request.p_Error}, this._Exception, false, this.Request.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getSettlementmasterCompleted != null) {
+                        this.getSettlementmasterCompleted.Invoke(this, new getSettlementmasterCompletedEventArgs(new object[] {
+                                    mResult,
+                                    p_Error}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
         
-        private sealed class SetupparametersRequest {
-            public Service1Client Owner;
-            public int tnDatasessionid;
-            public int tnAngleselection;
-            public string tcDatastring;
-            public string p_UserName;
-            public string p_Password;
-            public string tcFirmnumber;
-            public string tcFinancialyear;
-            public string p_Error;
-            public object userState;
-            
-            public SetupparametersRequest() {
-            }
-            
-            /// <summary>
-            /// This fetches the setup parameters through either tier. The result and the error text
-            /// are reported as a pair in the same way as the settlement lookup.
-            /// </summary>
-            public void Execute() {
+
+        public void getsetupparametersAsync(int tnDatasessionid, int tnAngleselection, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                Model.clsZipFile mResult = null;
                 Service1Client client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
                 try {
-                    if (this.Owner.TwoTier) {
-                        state.mResult = new BLL.bllService1(this.Owner.CurrentUserObj).getsetupparameters(this.tnDatasessionid, this.tnAngleselection, this.tcDatastring, this.p_UserName, this.p_Password, this.tcFirmnumber, this.tcFinancialyear, ref this.p_Error);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllService1(this.CurrentUserObj).getsetupparameters(tnDatasessionid, tnAngleselection, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, ref p_Error);
                     }
                     else {
                         client = ServiceFactory.CreateService1Client();
-                        state.mResult = client.getsetupparameters(this.tnDatasessionid, this.tnAngleselection, this.tcDatastring, this.p_UserName, this.p_Password, this.tcFirmnumber, this.tcFinancialyear, ref this.p_Error);
+                        mResult = client.getsetupparameters(tnDatasessionid, tnAngleselection, tcDatastring, p_UserName, p_Password, tcFirmnumber, tcFinancialyear, ref p_Error);
                     }
                 }
                 catch (System.Exception e) {
-                    state._Exception = e;
+                    _Exception = e;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(state.Raise));
-            }
-            
-            internal sealed class CompletionState {
-                public Service1Client.SetupparametersRequest Request;
-                public System.Exception _Exception;
-                public Model.clsZipFile mResult;
-                
-                public CompletionState() {
-                }
-                
-                public void Raise() {
-                    if (this.Request.Owner.adyk != null) {
-                        this.Request.Owner.adyk.Invoke(this.Request.Owner, new getsetupparametersCompletedEventArgs(new object[] {
-                                    this.mResult,
-                                    this.Request.p_Error}, this._Exception, false, this.Request.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getsetupparametersCompleted != null) {
+                        this.getsetupparametersCompleted.Invoke(this, new getsetupparametersCompletedEventArgs(new object[] {
+                                    mResult,
+                                    p_Error}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
         
-        private sealed class SetJobCollRequest {
-            public Service1Client Owner;
-            public System.Collections.Generic.List<string> tcJobName;
-            public System.Collections.Generic.List<string> tcJobUrl;
-            public System.Collections.Generic.List<string> tcStartDate;
-            public System.Collections.Generic.List<string> tcHour;
-            public System.Collections.Generic.List<string> tcMinuts;
-            public System.Collections.Generic.List<string> tcUserid;
-            public System.Collections.Generic.List<string> tcUserpass;
-            public System.Collections.Generic.List<string> tcDatastring;
-            public System.Collections.Generic.List<string> Freq;
-            public object userState;
-            
-            public SetJobCollRequest() {
-            }
-            
-            /// <summary>
-            /// This registers several jobs as one request. Its completion carries a list with one
-            /// entry per job, not a single string.
-            /// </summary>
-            public void Execute() {
+
+        public void LD_SetJob_CollAsync(System.Collections.Generic.List<string> tcJobName, System.Collections.Generic.List<string> tcJobUrl, System.Collections.Generic.List<string> tcStartDate, System.Collections.Generic.List<string> tcHour, System.Collections.Generic.List<string> tcMinuts, System.Collections.Generic.List<string> tcUserid, System.Collections.Generic.List<string> tcUserpass, System.Collections.Generic.List<string> tcDatastring, System.Collections.Generic.List<string> Freq, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                System.Collections.Generic.List<string> _Result = null;
                 Service1Client client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
                 // This stays null if the remote call fails or the lists are rejected before the
                 // loop starts. In that case the event reports null and no partial list.
-                state._Result = null;
                 try {
-                    if (this.Owner.TwoTier) {
+                    if (this.TwoTier) {
                         // In-process mode has no batch call, so the batch is run job by job
                         // through LD_SetJob. The remote branch sends all lists in one
                         // LD_SetJob_Coll call instead.
-                        state._Result = new System.Collections.Generic.List<string>();
-                        for (int i = 0; (i < this.tcJobName.Count); i = (i + 1)) {
+                        _Result = new System.Collections.Generic.List<string>();
+                        for (int i = 0; (i < tcJobName.Count); i = (i + 1)) {
                             // A fresh BLL object is built for each job, and each result is
                             // appended in input order, so result i matches job i. The loop runs to
                             // tcJobName.Count and indexes every other list by the same i, so each
@@ -353,161 +190,95 @@ namespace FenraTo.ServiceReference1 {
                             // reported error, and any results already gathered for earlier jobs
                             // are still passed on. An empty tcJobName gives an empty list, not
                             // null.
-                            string jobResult = new BLL.bllService1(this.Owner.CurrentUserObj).LD_SetJob(this.tcJobName[i], this.tcJobUrl[i], this.tcStartDate[i], this.tcHour[i], this.tcMinuts[i], this.tcUserid[i], this.tcUserpass[i], this.tcDatastring[i], this.Freq[i]);
-                            state._Result.Add(jobResult);
+                            string jobResult = new BLL.bllService1(this.CurrentUserObj).LD_SetJob(tcJobName[i], tcJobUrl[i], tcStartDate[i], tcHour[i], tcMinuts[i], tcUserid[i], tcUserpass[i], tcDatastring[i], Freq[i]);
+                            _Result.Add(jobResult);
                         }
                     }
                     else {
                         client = ServiceFactory.CreateService1Client();
                         // The lists are sent as they are. Any check on their lengths is left to
                         // the service.
-                        state._Result = client.LD_SetJob_Coll(this.tcJobName, this.tcJobUrl, this.tcStartDate, this.tcHour, this.tcMinuts, this.tcUserid, this.tcUserpass, this.tcDatastring, this.Freq);
+                        _Result = client.LD_SetJob_Coll(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq);
                     }
                 }
                 catch (System.Exception e) {
-                    state._Exception = e;
+                    _Exception = e;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(state.Raise));
-            }
-            
-            internal sealed class CompletionState {
-                public Service1Client.SetJobCollRequest Request;
-                public System.Exception _Exception;
-                public System.Collections.Generic.List<string> _Result;
-                
-                public CompletionState() {
-                }
-                
-                public void Raise() {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     // A handler attached or removed between the call and this point affects
                     // whether this run is reported, because the check is made only at raise time.
-                    if (this.Request.Owner.adyl != null) {
-                        this.Request.Owner.adyl.Invoke(this.Request.Owner, new LD_SetJob_CollCompletedEventArgs(new object[] {
-                                    this._Result}, this._Exception, false, this.Request.userState));
+                    if (this.LD_SetJob_CollCompleted != null) {
+                        this.LD_SetJob_CollCompleted.Invoke(this, new LD_SetJob_CollCompletedEventArgs(new object[] {
+                                    _Result}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
         
-        private sealed class SetJobRequest {
-            public Service1Client Owner;
-            public string tcJobName;
-            public string tcJobUrl;
-            public string tcStartDate;
-            public string tcHour;
-            public string tcMinuts;
-            public string tcUserid;
-            public string tcUserpass;
-            public string tcDatastring;
-            public string Freq;
-            public object userState;
-            
-            public SetJobRequest() {
-            }
-            
-            /// <summary>
-            /// This registers a single job with the same nine values that one entry of the batch
-            /// form carries.
-            /// </summary>
-            public void Execute() {
+
+        public void LD_SetJobAsync(string tcJobName, string tcJobUrl, string tcStartDate, string tcHour, string tcMinuts, string tcUserid, string tcUserpass, string tcDatastring, string Freq, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                string mResult = null;
                 Service1Client client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
-                state.mResult = null;
                 try {
-                    if (this.Owner.TwoTier) {
-                        state.mResult = new BLL.bllService1(this.Owner.CurrentUserObj).LD_SetJob(this.tcJobName, this.tcJobUrl, this.tcStartDate, this.tcHour, this.tcMinuts, this.tcUserid, this.tcUserpass, this.tcDatastring, this.Freq);
+                    if (this.TwoTier) {
+                        mResult = new BLL.bllService1(this.CurrentUserObj).LD_SetJob(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq);
                     }
                     else {
                         client = ServiceFactory.CreateService1Client();
-                        state.mResult = client.LD_SetJob(this.tcJobName, this.tcJobUrl, this.tcStartDate, this.tcHour, this.tcMinuts, this.tcUserid, this.tcUserpass, this.tcDatastring, this.Freq);
+                        mResult = client.LD_SetJob(tcJobName, tcJobUrl, tcStartDate, tcHour, tcMinuts, tcUserid, tcUserpass, tcDatastring, Freq);
                     }
                 }
                 catch (System.Exception e) {
-                    state._Exception = e;
+                    _Exception = e;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(state.Raise));
-            }
-            
-            internal sealed class CompletionState {
-                public Service1Client.SetJobRequest Request;
-                public System.Exception _Exception;
-                public string mResult;
-                
-                public CompletionState() {
-                }
-                
-                public void Raise() {
-                    if (this.Request.Owner.adym != null) {
-                        this.Request.Owner.adym.Invoke(this.Request.Owner, new LD_SetJobCompletedEventArgs(new object[] {
-                                    this.mResult}, this._Exception, false, this.Request.userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.LD_SetJobCompleted != null) {
+                        this.LD_SetJobCompleted.Invoke(this, new LD_SetJobCompletedEventArgs(new object[] {
+                                    mResult}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
         
-        private sealed class GetDateRequest {
-            public Service1Client Owner;
-            public System.DateTime tdTransactiondate;
-            public object userState;
-            
-            public GetDateRequest() {
-            }
-            
-            /// <summary>
-            /// This fetches two date strings for one transaction date. They are reported as Result
-            /// first, then the FO pay-in date.
-            /// </summary>
-            public void Execute() {
+
+        public void GetDateAsync(System.DateTime tdTransactiondate, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                string mResult = string.Empty;
+                string FOPayindate = string.Empty;
                 Service1Client client;
-                CompletionState state = new CompletionState();
-                state.Request = this;
-                state._Exception = null;
                 // Both strings start empty, not null. A failed call therefore still reports two
                 // empty strings alongside the exception.
-                state.mResult = string.Empty;
-                state.FOPayindate = string.Empty;
                 try {
-                    if (this.Owner.TwoTier) {
+                    if (this.TwoTier) {
                         // The in-process call fills both values through ref parameters on the
                         // state object. The remote call returns the first value and hands back the
                         // second as an out parameter. Either way both values end up in the same
                         // two state fields.
-                        new BLL.bllPaymentDeterminationReport(this.Owner.CurrentUserObj).GetDate(this.tdTransactiondate, ref state.mResult, ref state.FOPayindate);
+                        new BLL.bllPaymentDeterminationReport(this.CurrentUserObj).GetDate(tdTransactiondate, ref mResult, ref FOPayindate);
                     }
                     else {
                         // Each remote run creates its own client from the factory and does not
                         // reuse one held by the owner.
                         client = ServiceFactory.CreateService1Client();
-                        state.mResult = client.GetDate(out state.FOPayindate, this.tdTransactiondate);
+                        mResult = client.GetDate(out FOPayindate, tdTransactiondate);
                     }
                 }
                 catch (System.Exception e) {
-                    state._Exception = e;
+                    _Exception = e;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(state.Raise));
-            }
-            
-            internal sealed class CompletionState {
-                public Service1Client.GetDateRequest Request;
-                public System.Exception _Exception;
-                public string mResult;
-                public string FOPayindate;
-                
-                public CompletionState() {
-                }
-                
-                public void Raise() {
-                    if (this.Request.Owner.adyn != null) {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetDateCompleted != null) {
                         // The order here must match the getters of GetDateCompletedEventArgs: the
                         // first value is returned as the main result and the pay-in date second.
-                        this.Request.Owner.adyn.Invoke(this.Request.Owner, new GetDateCompletedEventArgs(new object[] {
-                                    this.mResult,
-                                    this.FOPayindate}, this._Exception, false, this.Request.userState));
+                        this.GetDateCompleted.Invoke(this, new GetDateCompletedEventArgs(new object[] {
+                                    mResult,
+                                    FOPayindate}, _Exception, false, userState));
                     }
-                }
-            }
+                }));
+            });
         }
     }
 }

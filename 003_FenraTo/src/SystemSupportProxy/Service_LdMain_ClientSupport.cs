@@ -550,16 +550,16 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
 
     public void getFirmLvlSecDetailsAsync(object userState = null) {
         System.Threading.Tasks.Task.Factory.StartNew(() => {
-            getFirmLvlSecDetailsCompletedEvenArgs args;
+            getFirmLvlSecDetailsCompletedEventArgs args;
             try {
-                Model.getFirmSecuritySC[] result = this.getFirmLvlSecDetailsAsync().Result;
-                args = new getFirmLvlSecDetailsCompletedEvenArgs(new object[] {
+                var result = this.getFirmLvlSecDetails();
+                args = new getFirmLvlSecDetailsCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
             catch (System.Exception ex) {
-                args = new getFirmLvlSecDetailsCompletedEvenArgs(null, ex, false, userState);
+                args = new getFirmLvlSecDetailsCompletedEventArgs(null, ex, false, userState);
             }
-            System.EventHandler<getFirmLvlSecDetailsCompletedEvenArgs> handler = this.getFirmLvlSecDetailsCompleted;
+            System.EventHandler<getFirmLvlSecDetailsCompletedEventArgs> handler = this.getFirmLvlSecDetailsCompleted;
             if ((handler != null)) {
                 handler(this, args);
             }
@@ -568,16 +568,16 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
     
     public void getFirmrightsAsync(int tnAngleselection, string tcOperator, string tcCalledFor, object userState = null) {
         System.Threading.Tasks.Task.Factory.StartNew(() => {
-            getFirmrightsCompletedEvenArgs args;
+            getFirmrightsCompletedEventArgs args;
             try {
-                Model.getFirmSecuritySC[] result = this.getFirmrightsAsync(tnAngleselection, tcOperator, tcCalledFor).Result;
-                args = new getFirmrightsCompletedEvenArgs(new object[] {
+                var result = this.getFirmrights(tnAngleselection, tcOperator, tcCalledFor);
+                args = new getFirmrightsCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
             catch (System.Exception ex) {
-                args = new getFirmrightsCompletedEvenArgs(null, ex, false, userState);
+                args = new getFirmrightsCompletedEventArgs(null, ex, false, userState);
             }
-            System.EventHandler<getFirmrightsCompletedEvenArgs> handler = this.getFirmrightsCompleted;
+            System.EventHandler<getFirmrightsCompletedEventArgs> handler = this.getFirmrightsCompleted;
             if ((handler != null)) {
                 handler(this, args);
             }
@@ -588,7 +588,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             FirmLvlSecuritySaveCompletedEventArgs args;
             try {
-                this.FirmLvlSecuritySaveAsync(listSave, lcOperator).Wait();
+                this.FirmLvlSecuritySave(listSave, lcOperator);
                 args = new FirmLvlSecuritySaveCompletedEventArgs(null, null, false, userState);
             }
             catch (System.Exception ex) {
@@ -605,7 +605,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             GetDBAUsersCompletedEventArgs args;
             try {
-                Model.DBAxGetFirmSC result = this.GetDBAUsersAsync(tcCalledFor).Result;
+                var result = this.GetDBAUsers(tcCalledFor);
                 args = new GetDBAUsersCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
@@ -623,7 +623,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             GetDBAUserDetailsCompletedEventArgs args;
             try {
-                Model.DBAxGetFirmSC result = this.GetDBAUserDetailsAsync(tcfirmnumber, tcOperator).Result;
+                var result = this.GetDBAUserDetails(tcfirmnumber, tcOperator);
                 args = new GetDBAUserDetailsCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
@@ -641,7 +641,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             GetIeuserCompletedEventArgs args;
             try {
-                Model.ModGetIeUser[] result = this.GetIeuserAsync(lcOperator).Result;
+                var result = this.GetIeuser(lcOperator);
                 args = new GetIeuserCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
@@ -659,7 +659,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             GetIeBrokCompletedEventArgs args;
             try {
-                Model.GetBrokMastIE[] result = this.GetIeBrokAsync(lcOperator).Result;
+                var result = this.GetIeBrok(lcOperator);
                 args = new GetIeBrokCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
@@ -677,7 +677,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             GetBrokMastCompletedEventArgs args;
             try {
-                Model.getBrokMasterfrmConfSC[] result = this.GetBrokMastAsync(lcOperator).Result;
+                var result = this.GetBrokMast(lcOperator);
                 args = new GetBrokMastCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
@@ -695,7 +695,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             GetMachconfigureDetailsCompletedEventArgs args;
             try {
-                Model.Machconfigure[] result = this.GetMachconfigureDetailsAsync(lcOperator).Result;
+                var result = this.GetMachconfigureDetails(lcOperator);
                 args = new GetMachconfigureDetailsCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
@@ -713,7 +713,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             UpdateUserBranchMasterCompletedEventArgs args;
             try {
-                this.UpdateUserBranchMasterAsync(tcOperator, tcAccountcodeprefix, tnAllowldlogin, tcBiosvendor, tcBiosversion, tnEntirebranch, tcBranchcode, tcComputername, tcDnsserveripaddress, tcFileextension, tcFloppydriveno, tcIpaddress, tnIpfilter, tcLogincreatedby, tcMacaddress, tcMainboardname, tcMainboardserialno, tcMainboardversion, tcMotherboardmanufacturer, tcNetworkcarddescription, tnVpnLogin, tcVpnLogin, tdBiosdate, tnCdrompresent, tnDealer, tnDrivecapacity, tnFamily, tnIntroducer, tnLargediskspace, tnLddiet, tnLogicaldrivecapacity, tnMemorysize, tnOsbuild, tnOstype, tnOsversion, tnProcessorspeed, tnRelationshipcode, tnSubfamily, tnSubho, tnTeamleader, tnStandardversion, tcSoftwareType, tcString, tcFirmFilter, tcBrokString).Wait();
+                this.UpdateUserBranchMaster(tcOperator, tcAccountcodeprefix, tnAllowldlogin, tcBiosvendor, tcBiosversion, tnEntirebranch, tcBranchcode, tcComputername, tcDnsserveripaddress, tcFileextension, tcFloppydriveno, tcIpaddress, tnIpfilter, tcLogincreatedby, tcMacaddress, tcMainboardname, tcMainboardserialno, tcMainboardversion, tcMotherboardmanufacturer, tcNetworkcarddescription, tnVpnLogin, tcVpnLogin, tdBiosdate, tnCdrompresent, tnDealer, tnDrivecapacity, tnFamily, tnIntroducer, tnLargediskspace, tnLddiet, tnLogicaldrivecapacity, tnMemorysize, tnOsbuild, tnOstype, tnOsversion, tnProcessorspeed, tnRelationshipcode, tnSubfamily, tnSubho, tnTeamleader, tnStandardversion, tcSoftwareType, tcString, tcFirmFilter, tcBrokString);
                 args = new UpdateUserBranchMasterCompletedEventArgs(null, null, false, userState);
             }
             catch (System.Exception ex) {
@@ -730,7 +730,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             UpdateIeuserMasterCompletedEventArgs args;
             try {
-                this.UpdateIeuserMasterAsync(o, lcOperator).Wait();
+                this.UpdateIeuserMaster(o, lcOperator);
                 args = new UpdateIeuserMasterCompletedEventArgs(null, null, false, userState);
             }
             catch (System.Exception ex) {
@@ -747,7 +747,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             UpdateIeSubBranchMasterCompletedEventArgs args;
             try {
-                this.UpdateIeSubBranchMasterAsync(lcOperator, lcBranchcode, lcAllowldlogin).Wait();
+                this.UpdateIeSubBranchMaster(lcOperator, lcBranchcode, lcAllowldlogin);
                 args = new UpdateIeSubBranchMasterCompletedEventArgs(null, null, false, userState);
             }
             catch (System.Exception ex) {
@@ -764,7 +764,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             GetMasterDetailsCompletedEventArgs args;
             try {
-                Model.GetMasterDetailsSC result = this.GetMasterDetailsAsync(tcSoftwareType, tcOperator).Result;
+                var result = this.GetMasterDetails(tcSoftwareType, tcOperator);
                 args = new GetMasterDetailsCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
@@ -782,7 +782,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             GetSubCodesDetailsCompletedEventArgs args;
             try {
-                Model.SubCodeSC result = this.GetSubCodesDetailsAsync(lcOperator).Result;
+                var result = this.GetSubCodesDetails(lcOperator);
                 args = new GetSubCodesDetailsCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
@@ -800,7 +800,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             getBankrecoimportDetailCompletedEventArgs args;
             try {
-                Model.ModCountryMastSC result = this.getBankrecoimportDetailAsync(tcCountryName).Result;
+                var result = this.getBankrecoimportDetail(tcCountryName);
                 args = new getBankrecoimportDetailCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
@@ -818,7 +818,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             BankstmtimpoCompletedEventArgs args;
             try {
-                Model.BankStmtImportSC result = this.BankstmtimpoAsync(LoListBankImport).Result;
+                var result = this.Bankstmtimpo(LoListBankImport);
                 args = new BankstmtimpoCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }
@@ -836,7 +836,7 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             getExchDetailsCompletedEventArgs args;
             try {
-                Model.getExchDetails[] result = this.getExchDetailsAsync(OptionCalled).Result;
+                var result = this.getExchDetails(OptionCalled);
                 args = new getExchDetailsCompletedEventArgs(new object[] {
                         result}, null, false, userState);
             }

@@ -16,7 +16,7 @@ namespace FenraTo.SystemSupportProxy
          /// </summary>
          public void getClientFiltereddetailsAsync(string lcBranchfilter, string lcFamilyfilter, string lcClientfilter, List<SendEmailClientDetails> listClients, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 // The result is captured by the dispatched lambda. The lambda reads it only after
                 // the try block ends, so it sees the final value or null.
@@ -61,7 +61,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void ServerfileuploadAsync(string tcSourcefile, string tcFilename,modSendEmail param, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 string mResult = null;
                 Exception _Exception = null;
@@ -94,7 +94,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void getInternetTradingvolumeAsync(int tnEntiredates, DateTime tdStartdate, DateTime tdEnddate, string tcExchangefilter, int tnStrikepriceplusprem,string tcClientCode, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -126,7 +126,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void getDosInternetTradingvolumeAsync(int tnEntiredates, DateTime tdStartdate, DateTime tdEnddate, string tcExchangefilter, int tnFileType, int tncopies, string tcfilename, int tnStrikepriceplusprem, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 // This is initialised to an empty string because the local path passes it by ref,
@@ -164,7 +164,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void CALTATRAContractSCAsync(List<ExchSpanMarginSC> lstCALTATRAContract, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -195,7 +195,7 @@ namespace FenraTo.SystemSupportProxy
         }
         public void FileImpExpstatAsync(int tnTrandatechk, DateTime tdStartdate, DateTime tdEnddate, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -228,7 +228,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void ExportNotionalDematAsync(modDirectPayoutparam param, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -260,7 +260,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void CtclExportAsync(string tcExchange, string tcOperation, int tnchkSuccessflag, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -290,7 +290,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void GetCreateNewFinancialYearAsync(object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -322,7 +322,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void GetTestConnectionAsync(string vUserName, string vPassword, string vServiceName, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 // The default is false, so a failed test and a connection that tests negative both
                 // give false. Only the Error property tells them apart.
@@ -357,7 +357,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void SetNewFinancialYearAsync(List<Model.SystemSupport.modCreateNewFinancialYear> vFile, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -389,7 +389,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void SetSystemConfigurationAsync(Model.SystemSupport.modSystemConfigure vSystemConfigure, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 // The configuration save reports back as a string, not a zip result. Handlers
                 // receive null when an exception occurs.
@@ -422,7 +422,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void getSebiMTFDetailsAsync(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSecExchangecode, string tcSecBooktypecode, int tnSecSettlement, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecBuyExchangecode, string tcSecBuyBooktypecode, int tnSecBuySettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -455,7 +455,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void ExportSebiMTFDetailsAsync(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcOperation, string tcXmlFilename, double tnTotalfundsrequired, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecOperation, string tcBuySecExchangecode, string tcBuySecBooktypecode, int tnBuySecSettlement, DateTime tdMarketdate, int tnApplyelmrate, int tnNewformat, DateTime tdFinancedate, DateTime tdFinanceplusdate, int tnIncluderepledgestocks, int tnActualLedgermethod, string tcSqExchangecode, string tcSqBooktypecode, int tnSqSettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, int tnUseAgreementnumber, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 // The grid comes back through a by-reference argument placed right after
@@ -492,7 +492,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void getProductMasterAsync(object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -524,7 +524,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void getOperatorWiseSecurityAsync(string Coperator, string OptionType, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -556,7 +556,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void getOperatorWiseDetailsAsync(string OptionType, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 clsZipFile mResult = null;
                 Exception _Exception = null;
@@ -588,7 +588,7 @@ namespace FenraTo.SystemSupportProxy
 
         public void SaveOperatorWiseDetailAsync(string tcFilename, string OptionType, object userState = null)
         {
-            ExecuteOnThread(() =>
+            System.Threading.Tasks.Task.Factory.StartNew(() =>
             {
                 string mResult = null;
                 Exception _Exception = null;
