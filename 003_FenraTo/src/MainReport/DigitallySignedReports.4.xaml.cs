@@ -1,5 +1,4 @@
 using AppControls;
-using AppControls.Report;
 using Serialization;
 using System;
 using System.Collections.Generic;
@@ -12,7 +11,6 @@ using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
 using DevExpress.Xpf.Grid;
 using System.Windows.Threading;
-using FenraTo.MyReportsService;
 using System.Drawing.Printing;
 using FenraTo.ReportProgressDuplexProxy;
 using System.ComponentModel;
@@ -20,14 +18,11 @@ using DevExpress.PdfViewer;
 using ProtoBuf;
 using DevExpress.Xpf.Core;
 using ICSharpCode.SharpZipLib.Zip;
-using AldeRia.bll;
 using DevExpress.Pdf;
 using DevExpress.Export;
 using DevExpress.XtraPrinting;
 using System.Security.Cryptography.X509Certificates;
 using System.Security.Cryptography;
-using iTextSharp.text.pdf;
-using DeOps;
 using System.Xml.Serialization;
 using System.Management;
 using DevExpress.Xpf.Printing;
@@ -108,7 +103,7 @@ namespace FenraTo.MainReport
                     llcmd = 10;
                 if (SingleHeaderCont == 1)
                     llcmd = 0;
-                var mkg = ((AldeRia.App)Application.Current).lcLicVal;
+                var mkg = ((FenraTo.App)Application.Current).lcLicVal;
                 // The 2111 passed with this history entry is a code the add-on service receives as
                 // is.
                 _proxyaddon.OptionHistoryAsync("Main Report", "Main Report-Contract Details - Merge Contract PDF Start", 2111);

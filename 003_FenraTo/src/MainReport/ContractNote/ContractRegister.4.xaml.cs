@@ -1,14 +1,9 @@
 using AppControls;
-using CustomsException;
 using DevExpress.Xpf.Grid;
-using LD.Model;
 using FenraTo;
 using FenraTo.AddonProxy;
-using LDMain.OrderBookService_PortInt;
-using LDMain.SysAdmin;
 using Microsoft.Win32;
 using Model;
-using Pigeons;
 using System;
 using System.Collections.Generic;
 using System.ServiceModel;
@@ -224,7 +219,7 @@ namespace FenraTo.MainReport.ContractNote
                 // A handler is added on every call to CheckRole. If the same client is reused, a
                 // later call subscribes again, and each completion then runs the handler once per
                 // subscription.
-                _OptionHistory.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(_OptionHistory_GetRolesDetailsCompleted);
+                _OptionHistory.GetRolesDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_OptionHistory_GetRolesDetailsCompleted);
                 // The request runs asynchronously, and its result arrives only through the
                 // completion handler, never as a return value of CheckRole.
                 _OptionHistory.GetRolesDetailsAsync("CONTRACTCANCEL", "", "", null);

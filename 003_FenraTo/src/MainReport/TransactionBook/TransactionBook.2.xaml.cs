@@ -23,10 +23,7 @@ using ProtoBuf;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
 using Model;
-using Helper;
 using DevExpress.Office.Utils;
-using LDMain.AddonHelper;
-using LDMain.ExportUtility;
 using System.Windows.Markup;
 using System.Drawing.Printing;
 using DevExpress.Xpf.Printing;
@@ -35,7 +32,7 @@ using DevExpress.Xpf.DocumentViewer;
 
 namespace FenraTo.MainReport.TransactionBook
 {
-    public partial class TransactionBook : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+    public partial class TransactionBook : BaseControl, IBaseControl
     {
         string lcXmlFileName = string.Empty;
         List<getotpnonconfirmationsqoff> _listotpnonconfirmationsqoff = null;

@@ -1,14 +1,7 @@
 using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
-using LD.Model;
-using LD.UserAuthorisation;
-using LD.UserAuthorisation.ViewModel;
-using LDMain.TransactionBookProxyNew;
-using FenraTo.MainReport.TransactionBook.ViewModel;
-using FenraTo.MainReport.TransactionBook.Model;
-using LDMain.ModuleControl.Utility;
-using LDMain.UserAuthorisation;
+using Model;
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -16,15 +9,11 @@ using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
 using DevExpress.Utils.Menu;
-using LDMain.Utility;
 using FenraTo.MainReportProxy;
-using LDMain.Report;
 using DevExpress.XtraReports.UI;
 using System.Data;
 using DevExpress.Xpf.Printing;
 using System.Data.SqlClient;
-using Dortelor.Classes;
-using LD.Utility;
 using System.Windows.Controls.Primitives;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Docking;
@@ -38,28 +27,8 @@ namespace FenraTo.MainReport.TransactionBook
     public partial class TransactionBook : BaseControl
     {
         #region Local Variable
-        /// <summary>
-        /// When true, PrepareExchangeOption uses the combo text as it stands and does not rebuild
-        /// it from the selection.
-        /// </summary>
-        private bool FormatComboFlag = false;
-        private MainReportsServiceClient mClient;
-        private DateTime tdTranDt;
         #endregion
 
-        public List<getSettlementMaster> _listSettlementEntity = new List<getSettlementMaster>();
-        private getSettlementMaster selectstring = new getSettlementMaster();
-        private string OptionType = string.Empty;
-        private string TraTyp = string.Empty;
-        /// <summary>
-        /// This is cleared at the start of each PrepareExchangeOption call and holds the last
-        /// filter it built.
-        /// </summary>
-        private string strInnerQuery = string.Empty;
-        /// <summary>
-        /// This receives both exchange out values from Helper.ExchBookSettle.
-        /// </summary>
-        private string exch = string.Empty;
 
         private void FormatComboString()
         {
