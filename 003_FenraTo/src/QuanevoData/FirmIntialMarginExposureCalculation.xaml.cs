@@ -24,19 +24,14 @@ using AppControls;
 
 using Model;
 
-using LDAddon;
 
 using FenraTo.MainReportProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.BillDataProxy;
-using LDMain.AdminUtilitiesDataProxy;
 
 using FenraTo.LDErrorWriter;
-using LDAddon.Helper;
 using System.ComponentModel;
 using System.Net.Mail;
-using Model.MasterReports;
 using DevExpress.Xpf.Grid.Printing;
 using DevExpress.XtraReports.UI;
 using System.Globalization;

@@ -5,7 +5,6 @@ using DevExpress.Xpf.Editors;
 using AppControls;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.Web.Reports;
 using System.Windows.Controls;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Grid;

@@ -1738,7 +1738,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
             mOptionHistory.GetRolesDetailsAsync("IMPORTMUTUALTRADES", "", "");
         }
 
-        void mOptionHistory_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void mOptionHistory_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
 
             mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);

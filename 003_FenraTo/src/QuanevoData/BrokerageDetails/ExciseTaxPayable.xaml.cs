@@ -19,8 +19,7 @@ using FenraTo.MISReports;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using Model;
-using LD.Model;
-using SolvoRa.Report.Report.QueryData.BrokerageDetails;
+using FenraTo.QueryData.BrokerageDetails;
 using FenraTo.AddonProxy;
 #endregion
 

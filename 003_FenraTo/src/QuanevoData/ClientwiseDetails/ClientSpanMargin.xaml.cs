@@ -6,28 +6,21 @@ using System.Windows.Controls;
 using System.Linq;
 using FenraTo.QueryDataProxy;
 using Model;
-using LD.Common;
+using FenraTo.Common;
 using AppControls;
 using DevExpress.Xpf.Grid;
 using Microsoft.Win32;
 using System.IO;
-using LD.PrintControls;
 using System.Globalization;
 using FenraTo.ReportDataProxy;
 using DevExpress.Data;
-using LD.Controls;
-using LD.PrintControls.ToolTips;
-using LD.MasterControls;
 using System.Reflection;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.LayoutControl;
-using LD.XtraReports;
 using DevExpress.Xpf.Core;
 using System.ServiceModel;
 using System.Windows.Media.Media3D;
-using ExtraReports;
-using Model.DayToDay.Demat_Stock_Transfer;
 using FenraTo.LDErrorWriter;
 using FenraTo.DayToDayProxy;
 using FenraTo.AddonProxy;
@@ -2061,7 +2054,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             }
         }
 
-        void _DayToDayProxy_getCompanyListCompleted(object sender, getCompanyListCompletedEventArgs e)
+        void _DayToDayProxy_getCompanyListCompleted(object sender, FenraTo.DayToDayProxy.getCompanyListCompletedEventArgs e)
         {
             IsLoading = false;
             _DayToDayProxy.getCompanyListCompleted -= new EventHandler<getCompanyListCompletedEventArgs>(_DayToDayProxy_getCompanyListCompleted);
@@ -2221,7 +2214,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             }
         }
 
-        void objqwery_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void objqwery_GetRolesDetailsCompleted(object sender, FenraTo.QueryDataProxy.GetRolesDetailsCompletedEventArgs e)
         {
             objqwery.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(objqwery_GetRolesDetailsCompleted);
 

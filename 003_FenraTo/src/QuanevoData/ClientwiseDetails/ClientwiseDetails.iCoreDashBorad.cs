@@ -4,20 +4,17 @@ using System.Windows.Controls;
 using AppControls;
 using DevExpress.Xpf.Editors;
 using LD;
-using SolvoRa.Query.ClientwiseDetails.Transactions;
 using FenraTo.ReportProgressDuplexProxy;
 using Model;
 using System.Collections.Generic;
 using DevExpress.Xpf.Controls;
 using FenraTo.QuanevoData.ClientwiseDetails.Transactions;
-using Utility;
 using System.ServiceModel.Channels;
 using System.Linq;
 using TalteTra;
 using DevExpress.Xpf.Charts;
 using System.ServiceModel;
 using DevExpress.Xpf.Printing;
-using LD.JSONHelpers;
 using System.IO;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails

@@ -7,19 +7,15 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 using AppControls;
-using Helper = AppControls.Helper;
+using Helper = FenraTo.Helper;
 using DevExpress.Data.Filtering;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrinting;
 using TalteTra;
-using LD.Model;
-using LDAddon.bll;
-using SolvoRa.Reports;
 using Model;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
-using SolvoRa.MarketInformation.Helpers;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails
 {

@@ -21,9 +21,7 @@ using DevExpress.Xpf.Grid.ConditionalFormatting;
 using DevExpress.XtraReports.UserDesigner.Native.PreviewToolbar;
 using DevExpress.XtraReports.UI;
 using System.Diagnostics;
-using FenraTo.QuanevoData.NSDLReport;
 using System.Reflection;
-using LDMain.TransactionForm;
 namespace FenraTo.QuanevoData.ClientwiseDetails
 {
     /// <summary>
@@ -31,32 +29,6 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
     /// </summary>
     public partial class DashBorad :BaseControl, IBaseControl
     {
-        #region Variables ,Properties
-        private DateTime ldCDSLClosingDate = new DateTime();
-        private FenraTo.QueryDataProxy.QuanevoDataServiceClient _QuanevoProxy;
-
-        benoperation _benoperation;
-
-        MyTabSignal _Tab_Selection_Criteria = null;
-        MyTabSignal _Tab_Client_Information = null;
-        DashBoardImages _DashBoardImages;
-        modDashBoardDPParam _NSDLCommonParam;
-        public FinanceFilterCriteria _FinancialDataContext;
-        public FinancialGridFilter _FinancialGridContext;
-        protected internal UltimateStatusDeliveryCriteria _UltimateDeliveryDataContext;
-        List<getClientlisttable> _ClientList;
-        public string ClientCode
-        {
-            get { return lcClientCode; }
-        }
-        private List<ComboBoxData> _DashBoardFormCollection;
-        CheckEdit nchkEntireExchange, nchkAccruedInterest;
-        private string lcClientCode;
-        private DateTime NSDLHoldingDate;
-        private DateTime CDSLHoldingDate;
-        private bool IsEnableNSDL;
-        private bool IsEnableCDSL;
-        #endregion
         #region Events
         private void DashBorad_Loaded(object sender, RoutedEventArgs e)
         {

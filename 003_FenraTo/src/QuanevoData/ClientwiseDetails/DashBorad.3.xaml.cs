@@ -7,10 +7,8 @@ using DevExpress.XtraPrinting.Native.LayoutAdjustment;
 using DevExpress.XtraRichEdit.Fields;
 using FenraTo;
 using FenraTo.CustomControl;
-using FenraTo.DashBordWindow;
 using Microsoft.Win32;
 using Model;
-using Net;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -19,7 +17,7 @@ using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Forms;
-using Helper = AppControls.Helper;
+using Helper = FenraTo.Helper;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails
 {

@@ -11,7 +11,6 @@ using FenraTo.MainReports;
 using QueryStrings = Model.QueryStrings;
 using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss;
 using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition;
-using LD.Model;
 namespace FenraTo.QuanevoData.ClientwiseDetails
 {
     public partial class DashBorad : BaseControl, IBaseControl

@@ -1,14 +1,12 @@
 using AppControls;
 using DevExpress.Xpf.Grid;
 using TalteTra;
-using LDAddon.bll;
 using FenraTo.MainReports;
 using FenraTo.QuanevoData;
 using FenraTo.QuanevoData.ClientwiseDetails.DashBoard;
 using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports;
 using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss;
 using FenraTo.QuanevoData.ClientwiseDetails.Transactions;
-using FenraTo.QuanevoData.Common;
 using FenraTo.Rakshak;
 using Model;
 using System;
@@ -21,11 +19,8 @@ using System.Windows.Data;
 using DevExpress.Xpf.Printing;
 using Microsoft.Win32;
 using System.ServiceModel;
-using Printing.Lib;
 using DevExpress.Xpf.Grid.TreeList;
 using System.Windows.Controls;
-using FenraTo.QuanevoData.ClientwiseDetails.TenFourLiquidEquence;
-using LDMain.ApplicationBookmark;
 using System.Collections.ObjectModel;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails

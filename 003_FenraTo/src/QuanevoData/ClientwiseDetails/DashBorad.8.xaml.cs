@@ -1,8 +1,6 @@
 using System;
 using System.Windows;
-using LDMain.AppCode;
 using System.Linq;
-using LDLogger;
 using DevExpress.Xpf.Editors;
 using System.Windows.Input;
 using System.Collections;
@@ -11,22 +9,17 @@ using System.Collections.Generic;
 using System.Xml.Serialization;
 using AppControls;
 using DevExpress.Xpf.Docking;
-using UIServices;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
 using System.Windows.Controls;
-using FenraTo.QueryData.Helper;
 using System.Globalization;
-using FenraTo.QueryData.DashBoardFormLoader;
 using System.Windows.Controls.Primitives;
 using System.Windows.Interop;
 using System.Diagnostics;
 using DevExpress.Xpf.Controls;
-using UIServices.Helpers;
 using DevExpress.Xpf.LayoutControl;
-using UIServices.Common;
 using DevExpress.XtraReports;
-using LDAddon.Common;
+using FenraTo.Common;
 using Microsoft.VisualBasic;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails

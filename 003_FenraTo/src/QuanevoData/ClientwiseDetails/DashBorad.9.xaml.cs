@@ -1,8 +1,6 @@
 using AppControls;
 using DevExpress.XtraPrinting;
 using TalteTra;
-using AldeRia.bll.BusinessClass;
-using FenraTo.Forms;
 using Model;
 using System;
 using System.Collections.Generic;

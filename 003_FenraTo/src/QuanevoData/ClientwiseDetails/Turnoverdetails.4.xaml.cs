@@ -9,13 +9,10 @@ using DevExpress.Xpf.Grid;
 using Model;
 using System.Windows.Input;
 using TalteTra;
-using WELVAVEX.Printing.Controls;
 using System.ServiceModel;
 using System.Data;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.DocumentViewer;
-using SolvoRa.Report;
-using SolvoRa.BLL;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails
 {

@@ -3,13 +3,10 @@ using System.Collections.Generic;
 using System.Linq;
 using DevExpress.Xpf.Grid;
 using FenraTo.QueryDataProxy;
-using LQMain.Utility;
 using AppControls;
 using DevExpress.Xpf.Core;
-using LDAddon.bll;
 using Model;
 
-using LDAddon.ModelAutoMapper;
 
 
 

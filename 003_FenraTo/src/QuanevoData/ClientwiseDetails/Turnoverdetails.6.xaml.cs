@@ -21,7 +21,6 @@ using DevExpress.XtraPrinting;
 using DevExpress.XtraReports.UserDesigner;
 using DevExpress.XtraPdfViewer;
 using System.Collections;
-using Helpers;
 using DevExpress.Xpf.DocumentViewer;
 using Xceed.Wpf.Toolkit;
 using Microsoft.VisualBasic.FileIO;
@@ -32,7 +31,6 @@ using DevExpress.LookAndFeel;
 using DevExpress.Utils;
 using DevExpress.XtraPrinting.Native;
 using DevExpress.XtraPrintingLinks;
-using System.ComponentModel.DataAnnotations;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.WindowsUI;
 namespace FenraTo.QuanevoData.ClientwiseDetails

@@ -1,16 +1,11 @@
 using AppControls;
-using SolvoRa.Report;
-using SolvoRa.Report.XtraReports;
 using FenraTo.AddonProxy;
 using FenraTo.CustomControl;
-using LDMain.Helpers;
 using FenraTo.MasterProxy;
 using FenraTo.MISReportProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.ReportProgressDuplexProxy;
-using LDMain.TemplateMaster;
-using LDMain.XAMLInterface;
 using Model;
 using System;
 using System.Collections.Generic;

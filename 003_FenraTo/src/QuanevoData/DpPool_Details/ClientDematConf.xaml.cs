@@ -1038,7 +1038,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
             }
         }
 
-        void _loReportProgressServiceClient_getWindowRptdemattransCompleted(object sender, getWindowRptdemattransCompletedEventArgs e)
+        void _loReportProgressServiceClient_getWindowRptdemattransCompleted(object sender, FenraTo.ReportProgressDuplexProxy.getWindowRptdemattransCompletedEventArgs e)
         {
             _loReportProgressServiceClient.getWindowRptdemattransCompleted -=
                 new EventHandler<getWindowRptdemattransCompletedEventArgs>

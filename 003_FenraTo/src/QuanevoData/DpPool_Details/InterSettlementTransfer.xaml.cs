@@ -244,7 +244,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
             }
         }
 
-        private void _AddonProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        private void _AddonProxy_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
             // The handler is detached first so that it only runs once for this request.
             _AddonProxy.GetRolesDetailsCompleted -= _AddonProxy_GetRolesDetailsCompleted;

@@ -8,19 +8,12 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.PropertyGrid;
 using DevExpress.Xpf.RichEdit;
 using DevExpress.Xpf.Printing;
-using LDAddon.bll;
-using SolvoRa.Report;
 using FenraTo;
 using FenraTo.AddonProxy;
-using FenraTo.Common.AttachExportStatus;
-using FenraTo.Common.Class;
-using FenraTo.Common.ConfirmationWindow;
 using FenraTo.LDErrorWriter;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.SmsProxy;
-using LDMain.Web.Reports;
-using LDMain.Web.Reports.QueryData;
+using FenraTo.QueryData;
 using TalteTra;
 using Microsoft.Win32;
 using Model;
@@ -647,13 +640,13 @@ namespace FenraTo.QuanevoData.DpPool_Details
         #endregion Catch
         #endregion Client_ExportCompleted
 
-        private void mclient_GetBenToPoolExportCompleted(object sender, GetBenToPoolExportCompletedEventArgs e)
+        private void mclient_GetBenToPoolExportCompleted(object sender, FenraTo.ReportDataProxy.GetBenToPoolExportCompletedEventArgs e)
         #region mclient_GetBenToPoolExportCompleted
         {
             ConfirmationWindow ocw;
             base.IsLoading = false;
             // The handler is detached on completion so a re-attached handler is not called twice.
-            objService.GetBenToPoolExportCompleted -= new EventHandler<GetBenToPoolExportCompletedEventArgs>(mclient_GetBenToPoolExportCompleted);
+            objService.GetBenToPoolExportCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetBenToPoolExportCompletedEventArgs>(mclient_GetBenToPoolExportCompleted);
             str = string.Empty;
             _listExport = new List<GetBeneficiaryToPool>();
             if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) && (!string.IsNullOrWhiteSpace(e.Result.ZipName) && e.Result.ZipStream != null))
@@ -1021,7 +1014,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
                 objService.Abort();
                 objService.BentoclientInstructionaddCompleted -= new System.EventHandler<BentoclientInstructionaddCompletedEventArgs>(objService_BentoclientInstructionaddCompleted);
                 objService.GetPoaToNbfcInstructionCompleted -= new System.EventHandler<GetPoaToNbfcInstructionCompletedEventArgs>(objService_GetPoaToNbfcInstructionCompleted);
-                objService.GetBenToPoolExportCompleted -= new EventHandler<GetBenToPoolExportCompletedEventArgs>(this.mclient_GetBenToPoolExportCompleted);
+                objService.GetBenToPoolExportCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetBenToPoolExportCompletedEventArgs>(this.mclient_GetBenToPoolExportCompleted);
                 objService.getPoaToNbfcBenDosFileCompleted -= new System.EventHandler<getPoaToNbfcBenDosFileCompletedEventArgs>(objService_getPoaToNbfcBenDosFileCompleted);
                 objService = null;
             }

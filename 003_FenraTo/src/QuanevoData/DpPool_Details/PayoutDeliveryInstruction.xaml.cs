@@ -4,8 +4,6 @@ using FenraTo;
 using FenraTo.LDErrorWriter;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
-using LDMain.Web.Reports;
-using LDMain.Web.Reports.QueryData.Dp_Pool_Details;
 using System;
 using System.Collections.Generic;
 using System.IO;

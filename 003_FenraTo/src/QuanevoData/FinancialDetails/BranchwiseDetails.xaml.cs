@@ -6,7 +6,6 @@ namespace FenraTo.QuanevoData.FinancialDetails
     using FenraTo.AddonProxy;
     using FenraTo.DayToDay;
     using FenraTo.LDErrorWriter;
-    using FenraTo.Mandatory_Report;
     using FenraTo.QueryDataProxy;
     using FenraTo.ReportDataProxy;
     using Model;

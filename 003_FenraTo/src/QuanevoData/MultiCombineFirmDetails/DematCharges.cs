@@ -11,7 +11,6 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
     using Model;
     using FenraTo.QueryDataProxy;
     using AppControls;
-    using FenraTo.EvnoNia;
     using System.Reflection;
 
     public partial class DematCharges : BaseControl, IBaseControl
@@ -137,7 +136,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
             }
             catch (Exception ex)
             {
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -152,7 +151,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
             }
             catch (Exception ex)
             {
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         public void fnOkClick()

@@ -4,8 +4,6 @@ using System.Linq;
 using System;
 using DevExpress.XtraReports.Native;
 using TalteTra;
-using SolvoRa.Report;
-using LDMain.Helper;
 using Model;
 using AppControls;
 

@@ -11,13 +11,10 @@ using System.Windows.Documents;
 using System.Windows.Input;
 using System.Windows.Markup;
 using DevExpress.Xpf.Editors;
-using LDAddon.Common;
-using LDAddon.bll;
 using FenraTo.Common;
 using System.IO;
 using System.Data.SqlClient;
 using System.Management;
-using LDMain.Models.User;
 using System.Xml.Serialization;
 using AppControls;
 using DevExpress.Xpf.Grid;
@@ -25,7 +22,7 @@ using System.ServiceModel;
 using FenraTo.QuanevoData;
 using FenraTo.AddonProxy;
 using System.Windows.Threading;
-using LD.Model;
+using Model;
 #endregion
 
 namespace FenraTo.QuanevoData.MultiCombineFirmDetails

@@ -1,21 +1,16 @@
 #region Using Directives
 
-using LD.Model;
+using Model;
 
 using AppControls;
 
 using DevExpress.Xpf.Grid;
 
-using LDAddon.bll;
 
-using TalteTra.EAssignmentHandling;
 using TalteTra;
-using TalteTra.CompanyRightsHandler;
-using TalteTra.KeyBoardShortcuts;
 
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Accordion;
-using LDAddon.bll.Relative_Risk_Factor;
 using FenraTo.QueryDataProxy;
 using Microsoft.VisualBasic;
 using System.Windows;
@@ -28,12 +23,10 @@ using System.Windows.Input;
 using System.Windows.Controls;
 using System.Windows.Threading;
 using DevExpress.XtraReports;
-using TalteTra.QuanevoData;
-using TalteTra.QuanevoData.ServiceSwitcher;
+using FenraTo.QuanevoData;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Printing;
 using System.Windows.Markup;
-using LDSettings;
 
 
 #endregion

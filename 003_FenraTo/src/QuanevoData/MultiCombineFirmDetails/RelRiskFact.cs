@@ -23,7 +23,6 @@ using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Layout.Core;
 using System.Windows.Automation;
 using AppControls;
-using LD.ExceptionHandler;
 using Model;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Bars;
@@ -35,7 +34,6 @@ using DevExpress.Xpf.Ribbon;
 using DevExpress.Export.Xl;
 using System.Reflection.Emit;
 using System.Linq;
-using F = Functions;
 using DevExpress.Data;
 
 namespace FenraTo.QuanevoData.MultiCombineFirmDetails

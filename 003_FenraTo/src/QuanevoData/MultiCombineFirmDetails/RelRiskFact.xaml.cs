@@ -8,13 +8,10 @@ using AppControls;
 using System.Collections;
 using Model = FenraTo.QueryDataProxy;
 using System.ComponentModel;
-using LD.Classes;
 using System.Windows.Interop;
 using System.Windows.Threading;
-using drameRel.Utilities;
 using ServerSerialization;
-using LD.Model;
-using DXDATA;
+using Model;
 using FenraTo.QueryDataProxy;
 using System.Globalization;
 

@@ -162,7 +162,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -200,7 +200,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         
         }

@@ -8,9 +8,7 @@ using DevExpress.Xpf.Grid;
 using System.Reflection;
 using AppControls;
 using FenraTo.ClientMaster;
-using Model = LD.Model;
 using QueryDataProxy = FenraTo.QueryDataProxy;
-using LDMain.LogUtility;
 using FenraTo.LDErrorWriter;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard

@@ -14,12 +14,8 @@ using Model;
 using FenraTo.DayToDayProxy;
 using FenraTo.ServiceReference1;
 using DevExpress.Xpf.Grid;
-using LD.WPFHelpers;
 using System.Globalization;
-using System.ComponentModel.Composition;
 using FenraTo.ReportDataProxy;
-using GridHelper;
-using LDMain.StockWorkBench;
 using System.Reflection;
 using DevExpress.Xpf.LayoutControl;
 

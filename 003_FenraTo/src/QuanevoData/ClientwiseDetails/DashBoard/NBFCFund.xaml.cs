@@ -4,7 +4,6 @@ using System.Windows.Data;
 using AppControls;
 using System.Collections.Generic;
 using System.Windows.Controls;
-using LDAddon.bll;
 
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraReports.UI;
@@ -16,8 +15,6 @@ using FenraTo.QuanevoData.ClientwiseDetails.DashBoard;
 using Model;
 using FenraTo.QueryDataProxy;
 using System.ServiceModel;
-using DeCompress;
-using WCFCommonService;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
 {

@@ -593,7 +593,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat
             }
         }
 
-        void objReport_ExportDeliveryPositionCompleted(object sender, ExportDeliveryPositionCompletedEventArgs e)
+        void objReport_ExportDeliveryPositionCompleted(object sender, FenraTo.ReportDataProxy.ExportDeliveryPositionCompletedEventArgs e)
         {
             objReport.ExportDelSharesRptCompleted -= objReport_ExportDelSharesRptCompleted;
             try

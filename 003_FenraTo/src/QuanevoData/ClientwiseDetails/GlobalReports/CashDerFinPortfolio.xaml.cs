@@ -9,7 +9,7 @@ using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using Model;
 using TalteTra;
-using SolvoRa.Report.Report.QueryData.ClientwiseDetails.GlobalReports;
+using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;

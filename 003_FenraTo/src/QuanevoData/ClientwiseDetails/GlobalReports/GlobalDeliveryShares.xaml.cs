@@ -10,7 +10,6 @@ using DevExpress.Xpf.Grid;
 using AppControls;
 using TalteTra;
 using Model;
-using LDAddon.bll;
 using FenraTo.Common;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;

@@ -16,7 +16,7 @@ using System.Windows.Threading;
 using System.Linq;
 using System.Reflection;
 
-using SolvoRa.Report.Report.QueryData.ClientwiseDetails.GlobalReports;
+using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports;
 using Serialization;
 using Xceed.Wpf.Toolkit;
 

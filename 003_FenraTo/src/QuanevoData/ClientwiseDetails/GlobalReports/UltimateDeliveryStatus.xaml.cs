@@ -14,7 +14,6 @@ using FenraTo.ReportProgressDuplexProxy;
 using FenraTo.QuanevoData;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
-using LDAddon.bll.Utilities;
 using DevExpress.Xpf.Editors;
 using Serialization;
 using System.Reflection;
@@ -692,7 +691,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
             }
         }
 
-        private void _ReportDataProxy_FiletoClszipCompleted(object sender, FiletoClszipCompletedEventArgs e)
+        private void _ReportDataProxy_FiletoClszipCompleted(object sender, FenraTo.ReportDataProxy.FiletoClszipCompletedEventArgs e)
         {
             _ReportDataProxy.FiletoClszipCompleted -= _ReportDataProxy_FiletoClszipCompleted;
             List<clsZipFile> mContainer = new List<clsZipFile>();

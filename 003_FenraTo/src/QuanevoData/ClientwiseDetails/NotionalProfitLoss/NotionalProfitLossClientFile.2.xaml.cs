@@ -7,7 +7,6 @@ using System.Windows.Ink;
 using System.Windows.Media.Animation;
 using System.Collections.Generic;
 using AppControls;
-using LDMain.BusinessClass;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss 
 { 

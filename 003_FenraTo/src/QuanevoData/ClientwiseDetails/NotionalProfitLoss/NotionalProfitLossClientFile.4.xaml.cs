@@ -6,7 +6,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 using DevExpress.Xpf.Editors;
-using LDAddon.BLL;
 using System.Windows.Media.Animation;
 using FenraTo.LDErrorWriter;
 using Model;

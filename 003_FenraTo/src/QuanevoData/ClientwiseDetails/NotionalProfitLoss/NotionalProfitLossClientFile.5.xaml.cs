@@ -1,9 +1,7 @@
 using AppControls;
-using LD.Accounts.CommonFunc;
 using Model;
 using FenraTo.ReportDataProxy;
-using LDMain.Web.Reports.QueryData.ClientwiseDetails.NotionalProfitLoss;
-using ProxyClasses;
+using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss;
 using Serialization;
 using DevExpress.Xpf.RichEdit;
 using System;

@@ -5,14 +5,11 @@ using FenraTo.ReportDataProxy;
 using Model;
 using System.Windows;
 using DevExpress.Xpf.Grid;
-using SolvoRa.Report.Report.QueryData.ClientwiseDetails.DelSharesDemat;
 using DevExpress.Xpf.RichEdit;
 using System.IO;
-using BussinessLogic;
 using System.IO.Compression;
 using Serialization;
 using System.Xml;
-using Support.Zip;
 using System.ServiceModel;
 using FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat;
 

@@ -7,18 +7,13 @@ using System.Windows;
 using System.Collections.Generic;
 using System.Windows.Controls;
 using DevExpress.Xpf.Editors;
-using TalteTra.Domains;
 using AppControls;
 using FenraTo.AddonProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat;
 using Model;
-using SolvoRa.Helper;
 using TalteTra;
-using SolvoRa.Report;
-using LD.Print;
-using LDMain.ReportMail;
 using System.Windows.Input;
 using DevExpress.XtraReports.UI;
 using FenraTo.LDErrorWriter;
@@ -172,7 +167,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
             }
         }
 
-        private void objAddon_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e)
+        private void objAddon_getClientlisttableCompleted(object sender, FenraTo.AddonProxy.getClientlisttableCompletedEventArgs e)
         {
             // Loading is cleared first so a failure below does not leave the busy indicator on.
             IsLoading = false;

@@ -8,8 +8,6 @@ using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
-using LDAddon.RepositoryLD.Entities;
-using LDMain.LD;
 using Model;
 using FenraTo.LDErrorWriter;
 using FenraTo.QueryDataProxy;

@@ -1,5 +1,5 @@
 using System.Windows;
-using LD.Model;
+using Model;
 using AppControls;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss

@@ -1,31 +1,18 @@
 using AppControls;
-using DralevexRISK;
 using Model;
-using LDMain.QueryServiceReference;
-using LDMain.ReportServiceReference;
 using System;
 using System.Collections.Generic;
 using System.Globalization;
 using System.Linq;
 using DevExpress.XtraReports.UI;
-using LDAddon;
 using FenraTo.AddonProxy;
-using WELVAVEX.Service;
 using FenraTo.QueryDataProxy;
-using FenraTo.QuanevoData.ClientwiseDetails.Common_XAML;
-using FenraTo.QuanevoData.ClientwiseDetails.Common_XAML.PreviewCommon;
 using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports;
-using FenraTo.QuanevoData.ClientwiseDetails.SocketCommon;
 using DevExpress.Data;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Editors;
-using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss.EMAIL;
 using System.Windows;
-using LDMain.ClientOperationServiceReference;
-using WCF.LogWriter;
 using FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat;
-using AppClasses;
-using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.Collateral;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
 {

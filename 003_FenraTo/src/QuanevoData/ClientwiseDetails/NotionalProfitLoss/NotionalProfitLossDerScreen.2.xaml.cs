@@ -1,31 +1,16 @@
 #region Directives
 
 using AppControls;
-using DataAccess;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Printing;
-using LD.Model;
-using LDAddon.BLL;
-using LDApplication.Xpf.View.Account;
-using LDInterface;
-using LDMain.DataSync;
-using LDMain.DataSync.Offline;
-using LDMain.FilterScreen;
 using FenraTo.LDErrorWriter;
-using LDMain.Login;
+using Model.Login;
 using FenraTo.MainReportProxy;
-using LDMain.Properties;
 using FenraTo.QueryDataProxy;
 using FenraTo.QuanevoData;
-using FenraTo.QuanevoData.ExchangeAccount;
-using FenraTo.QuanevoData.ExchangeAccount.FOBilling;
 using FenraTo.ReportDataProxy;
-using LDMain.Reports.ConfirmationFormReports;
-using LDMain.Reports.FOBilling;
-using LDMain.Utilities;
-using LDMain.Utilities.RequestDispatcher;
 using Model;
 using System;
 using System.Collections.Generic;
@@ -50,7 +35,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
 
         #region clinet  //1
 
-        private void objQuanevo_getClientListCompleted(object sender, getClientListCompletedEventArgs e) {
+        private void objQuanevo_getClientListCompleted(object sender, FenraTo.QueryDataProxy.getClientListCompletedEventArgs e) {
             // The client may already be gone when a late callback arrives. Returning here avoids
             // touching it.
             if (objQuanevo == null) return;
@@ -270,7 +255,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
         /// <summary>
         /// When no rows come back without an error, nothing is shown and no data is loaded.
         /// </summary>
-        private void _MainReportProxy_getClientlisttableCompleted(object sender, getClientlisttableCompletedEventArgs e) {
+        private void _MainReportProxy_getClientlisttableCompleted(object sender, FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs e) {
             IsLoading = false;
             _MainReportProxy.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(_MainReportProxy_getClientlisttableCompleted);
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out listClients, false)) {
@@ -287,7 +272,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
         }
         #endregion
 
-        private void objQuanevo_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e) {
+        private void objQuanevo_GetRolesDetailsCompleted(object sender, FenraTo.QueryDataProxy.GetRolesDetailsCompletedEventArgs e) {
             objQuanevo.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(objQuanevo_GetRolesDetailsCompleted);
 
             // Edit is enabled from the first role result only.

@@ -18,12 +18,9 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using TalteTra;
 using FenraTo.LDErrorWriter;
-using LDMain.LdSqliteFactory;
 using FenraTo.QueryDataProxy;
-using LDMain.SMSProxy;
 using Microsoft.Win32;
 using Model;
-using ShareI_O;
 
 #endregion
 

@@ -7,13 +7,10 @@ using System.Windows.Controls;
 using AppControls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
-using LDMain.DerivativeTerminal.DerSearch;
 using FenraTo.LDErrorWriter;
 using Model;
 using FenraTo.QueryDataProxy;
-using AppControls.Utilities;
 using System.ServiceModel;
-using LDMain.SortFilter;
 #endregion
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss

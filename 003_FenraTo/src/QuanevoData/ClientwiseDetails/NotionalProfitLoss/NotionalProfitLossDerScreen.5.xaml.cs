@@ -15,15 +15,12 @@ using FenraTo.QueryDataProxy;
 using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss;
 using Model;
 using FenraTo.CustomControl;
-using EvnoNia;
 using Serialization;
 using DevExpress.Xpf.Bars;
 using System.Windows.Resources;
 using FenraTo.AddonProxy;
-using ReportProgress;
 using System.IO;
 using System.Xml.Serialization;
-using static FenraTo.CustomControl.clsCommon;
 using System.Windows.Markup;
 using FenraTo.ReportProgressDuplexProxy;
 using DevExpress.Xpf.Editors;
@@ -202,7 +199,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
                 }
             } catch (Exception ex) {
                 IsLoading = false;
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -233,7 +230,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
 
             } catch (Exception ex) {
                 IsLoading = false;
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -317,7 +314,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
                     CallSettlementDetails();
 
             } catch (Exception ex) {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

@@ -21,13 +21,11 @@ using System.Windows.Controls.Primitives;
 using FenraTo.ReportDataProxy;
 using static Model.GeneralClass;
 using System.ComponentModel;
-using LDMain.OnBoardProxy;
 using DevExpress.Xpf.Editors.Settings;
 using FenraTo.Common;
 using DevExpress.Xpf.Grid.LookUp;
 using FenraTo.CustomControl;
 using FenraTo.MainReportProxy;
-using LDAddon.bll;
 using FenraTo.ReportProgressDuplexProxy;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss

@@ -1,6 +1,4 @@
 using AppControls;
-using SolvoRa.Report;
-using SolvoRa.ReportQuery;
 using FenraTo.AddonProxy;
 using FenraTo.Common;
 using FenraTo.CustomControl;
@@ -10,6 +8,7 @@ using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss;
 using FenraTo.ReportDataProxy;
 using FenraTo.ReportProgressDuplexProxy;
 using Model;
+using tblld = Model.tblld;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -19,7 +18,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Threading;
 using DevExpress.Xpf.Grid;
-using FenraTo.QueryData.Reports;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.Transactions
 {

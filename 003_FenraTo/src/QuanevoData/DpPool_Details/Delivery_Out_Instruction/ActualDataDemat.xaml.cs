@@ -3,8 +3,6 @@ using System.Windows;
 using System.Collections.Generic;
 using AppControls;
 using DevExpress.Xpf.Editors;
-using LDMain.FinishedReports;
-using LDMain.Web.Reports.QueryData.Dp_Pool_Details;
 using DevExpress.XtraReports.UI;
 using Model;
 using System.Management;

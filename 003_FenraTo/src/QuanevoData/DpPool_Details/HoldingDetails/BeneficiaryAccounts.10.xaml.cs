@@ -1,6 +1,4 @@
 using AppControls;
-using BLL;
-using BLL.Report.Helper;
 using Model;
 using System;
 using System.Collections.Generic;

@@ -16,7 +16,7 @@ using Model;
 using System.Reflection;
 using TalteTra;
 using System.Windows.Forms;
-using SolvoRa.Common;
+using FenraTo.Common;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors;
@@ -30,9 +30,7 @@ using DevExpress.XtraPrintingLinks;
 using DevExpress.XtraPrinting.Preview.Native;
 
 using FenraTo.MasterProxy;
-using LDMain.UserProxy;
 using FenraTo.QueryDataProxy;
-using LDMain.MessengerProxy;
 using FenraTo.LDErrorWriter;
 
 

@@ -1,6 +1,5 @@
 using AppControls;
 using DevExpress.XtraPrinting;
-using Helpers;
 using Model;
 using FenraTo.QueryDataProxy;
 using Serialization;
@@ -22,12 +21,9 @@ using System.Security.Principal;
 using System.Security.Cryptography;
 using System.Text;
 using System.Windows.Input;
-using SolvoRa.Report.APILogic;
 using DevExpress.Xpf.Core.Native;
 using FenraTo.ReportProgressDuplexProxy;
 using System.Xml.Xsl;
-using LDAddon.bll;
-using SolvoRa.Report.Properties;
 
 namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
 {

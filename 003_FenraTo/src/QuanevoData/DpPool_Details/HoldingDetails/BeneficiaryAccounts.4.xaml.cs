@@ -9,16 +9,13 @@ using Model;
 using FenraTo.QueryDataProxy;
 using System.Windows.Controls;
 using DevExpress.Xpf.Grid.LookUp;
-using LDMain.AppController;
 using System.Globalization;
 using DevExpress.Printing.Core;
 using System.IO;
 using DevExpress.Printing;
 using FenraTo.ReportDataProxy;
 using DevExpress.Xpf.Editors;
-using FenraTo.QuanevoData.Reports.BeneficiaryReports;
 using DevExpress.Xpf.DocumentViewer;
-using AppControls.LDReports;
 
 namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
 {

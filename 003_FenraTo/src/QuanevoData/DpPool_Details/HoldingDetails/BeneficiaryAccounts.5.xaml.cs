@@ -4,8 +4,6 @@ using AppControls;
 using DevExpress.Xpf.Grid;
 using FenraTo.QueryDataProxy;
 using FenraTo.MasterProxy;
-using LDMain.utilities;
-using LDMain.utilities.Common;
 using Model;
 using System;
 using System.Collections.Generic;

@@ -170,7 +170,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails {
                 }
             }
             catch (System.Exception Ex) {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(Ex.Message, Ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(Ex.Message, Ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 base.IsLoading = false;
                 this.Enabledisablecontrol(true);
                 this.myFlipper.StopTimer();
@@ -252,7 +252,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails {
                 this.oUpload.StartUpload();
             }
             catch (System.Exception Ex) {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(Ex.Message, Ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(Ex.Message, Ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         
@@ -289,12 +289,6 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails {
             AppControls.MessageHelper.Show(e.Message);
         }
 
-        /// <summary>
-        /// Doubles single quotes so a value stays inside its SQL string literal
-        /// </summary>
-        private static string EscapeSqlLiteral(string value) {
-            return (value == null) ? null : value.Replace("\'", "\'\'");
-        }
     }
 }
 

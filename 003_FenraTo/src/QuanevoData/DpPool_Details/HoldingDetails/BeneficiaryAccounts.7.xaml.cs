@@ -14,10 +14,6 @@ using System.Reflection;
 using DevExpress.Xpf.Core;
 using FenraTo;
 using System.Collections.ObjectModel;
-using LDMain.Web;
-using LDMain.Web.Reports.QueryData.Dp_Pool_Details;
-using LDMain.Web.Reports;
-using Model.DayToDayProxy;
 using FenraTo.DayToDayProxy;
 
 namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails

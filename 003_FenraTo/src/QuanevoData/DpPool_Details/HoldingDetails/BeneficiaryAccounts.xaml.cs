@@ -7,7 +7,6 @@ using System.ServiceModel;
 using Microsoft.Win32;
 using DevExpress.Xpf.Grid;
 using DevExpress.XtraPrinting;
-using Message = SolvoRa.Properties.Resources;
 using Model;
 using AppControls;
 using FenraTo.QueryDataProxy;

@@ -1,5 +1,3 @@
-using LDMain.Web.Reports.QueryData.Dp_Pool_Details;
-using SolvoRa.Report.Report.QueryData.Dp_Pool_Details;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -16,7 +14,6 @@ using System.Drawing.Printing;
 using FenraTo;
 using System.Windows.Input;
 using FenraTo.ReportDataProxy;
-using LDAddon.bll;
 using System.IO;
 using DevExpress.Xpf.PdfViewer;
 using DevExpress.XtraReports;
@@ -104,7 +101,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.InterDepositoryInstruction
             else
                 _AddonProxy.GetRolesDetailsAsync("DPPOOLDETAILS", "", "", null);
         }
-        void _AddonProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        void _AddonProxy_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
             _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
             Crud.EnableButton(ButtonType.Ok, Convert.ToBoolean(e.Result[0]));

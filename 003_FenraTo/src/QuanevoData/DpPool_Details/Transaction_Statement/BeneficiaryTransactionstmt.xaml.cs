@@ -12,7 +12,6 @@ using System.Windows.Controls;
 using System.Windows.Input;
 using AppControls;
 using TalteTra;
-using LDMain.Web.Reports.QueryData.Dp_Pool_Details.TransactionStatement;
 using Model;
 using System.Reflection;
 using QD = FenraTo.QueryDataProxy;

@@ -14,7 +14,6 @@ using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.AddonProxy;
 using DevExpress.XtraPrinting;
-using LDMain.Web.Reports.Master.CompanyMaster;
 using FenraTo.LDErrorWriter;
 using System.IO;
 using System.Reflection;

@@ -13,7 +13,6 @@ using System.Windows.Threading;
 using FenraTo.ReportDataProxy;
 using Microsoft.CSharp.RuntimeBinder;
 using Model;
-using LDMain.Web.Reports.Master.CompanyMaster;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandingPos
 {

@@ -34,7 +34,6 @@ using DevExpress.XtraReports.UI;
 
 using DevExpress.XtraReports;
 
-using LDMain.Web.Reports;
 
 
 
@@ -48,7 +47,6 @@ using DevExpress.XtraPrinting;
 
 using FenraTo.QueryDataProxy;
 
-using ReportModelClassRep;
 
 using FenraTo.ReportDataProxy;
 
@@ -285,7 +283,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
         #region   .......  For Print Click  .......
 
-        private void mWindowRep_getDosArbitrageSmryCompleted(object sender, getDosArbitrageSmryCompletedEventArgs e)
+        private void mWindowRep_getDosArbitrageSmryCompleted(object sender, FenraTo.ReportDataProxy.getDosArbitrageSmryCompletedEventArgs e)
 
         {
 
@@ -396,7 +394,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
 
 
-        void loWebSrv_getDosArbitrageSmryCompleted(object sender, getDosArbitrageSmryCompletedEventArgs e)
+        void loWebSrv_getDosArbitrageSmryCompleted(object sender, FenraTo.QueryDataProxy.getDosArbitrageSmryCompletedEventArgs e)
 
         {
 

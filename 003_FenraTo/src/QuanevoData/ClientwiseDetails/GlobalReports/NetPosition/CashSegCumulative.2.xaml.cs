@@ -1,9 +1,6 @@
 using AppControls;
 using DevExpress.XtraPrinting;
-using LDAddon.bll;
 using FenraTo.AddonProxy;
-using LDMain.ClientwiseDetailsProxy;
-using LDMain.CommonProxy;
 using FenraTo.iTradeProxy;
 using Model;
 using System;

@@ -6,20 +6,15 @@ using System.Windows.Media.Animation;
 using AppControls;
 using Model;
 
-using FenraTo.QuanevoData.ClientwiseDetails.Lookup;
 using System.Reflection;
 using System.Globalization;
 using FenraTo.LDErrorWriter;
-using LDMain.LDReportWriter;
-using NLogsWriter;
 using System.Windows.Controls;
 using FenraTo.QueryDataProxy;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraExport.Xmlsss;
-using BSFunctions;
 using DevExpress.XtraPrintingLinks;
 using DevExpress.XtraReports.UI;
-using AppControls.MyLookUp;
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 {
     public partial class CashSegCumulative : BaseControl

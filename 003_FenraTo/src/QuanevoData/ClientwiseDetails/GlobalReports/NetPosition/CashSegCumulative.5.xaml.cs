@@ -1,8 +1,7 @@
 using AppControls;
 using DevExpress.Mvvm.UI;
 using DevExpress.Xpf.Grid;
-using LD.Model;
-using AldeRia.BLL;
+using Model;
 using FenraTo.LDErrorWriter;
 using FenraTo.QuanevoData;
 using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition;

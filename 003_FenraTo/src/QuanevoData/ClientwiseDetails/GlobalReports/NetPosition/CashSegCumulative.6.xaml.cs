@@ -9,19 +9,12 @@ using DevExpress.Xpf.Grid;
 using System.Xml.Serialization;
 using System.Reflection;
 using System.Data.SqlClient;
-using LDAddon;
-using LDAddon.Reports;
-using LDMain.LDSettingWriter;
-using LD.Model.LDDrillDown;
-using LD.Model;
+using Model;
 using DevExpress.Xpf.Editors;
 using System.Data.Common;
-using LDAddon.bll;
-using LD.Settings;
 using DevExpress.Xpf.Editors.Filtering;
 using DevExpress.Data.Filtering;
 using DevExpress.XtraPrinting;
-using LDMain.ReportStandardization;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 {

@@ -1,14 +1,7 @@
 using AppControls;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Printing;
-using FenraTo.PdfExportClass;
-using TalteTra.Log;
-using LD.Model;
-using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.index;
-using FenraTo.ServiceDetails;
-using FenraTo.ServiceFactory;
-using FenraTo.UIControlBllClasses;
-using FenraTo.UIUtlities;
+using Model;
 using Microsoft.Win32;
 using System;
 using System.Collections.Generic;
@@ -19,7 +12,6 @@ using System.Windows.Threading;
 using System.ServiceModel;
 using DevExpress.Xpf.Grid;
 using FenraTo.CustomControl;
-using FenraTo.ServiceInterface;
 
 using System.Security.Cryptography.X509Certificates;
 

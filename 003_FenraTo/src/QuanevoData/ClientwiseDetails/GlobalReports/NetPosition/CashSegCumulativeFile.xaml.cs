@@ -2,24 +2,19 @@ using AppControls;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Printing;
 using TalteTra;
-using LD.Model;
-using AldeRia.bll;
-using AldeRia.bll.ShareTradingReports;
+using Model;
 using FenraTo.LDErrorWriter;
 using FenraTo.MainReportProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition;
 using FenraTo.ReportDataProxy;
-using FenraTo.Report.QueryData.ClientwiseDetails.GlobalReports.NetPosition;
 using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Controls;
-using ClientModel = LD.Model;
+using ClientModel = Model;
 using System.IO;
-using FenraTo.Client_Billing.GlobalMaster;
-using Model = AldeRia.bll;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 {
@@ -143,7 +138,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         /// </summary>
         /// <param name="sender">Sender</param>
         /// <param name="e">getPortfolioDosFileCompletedEventArgs</param>
-        void objservice_getPortfolioDosFileCompleted(object sender, getPortfolioDosFileCompletedEventArgs e)
+        void objservice_getPortfolioDosFileCompleted(object sender, FenraTo.ReportDataProxy.getPortfolioDosFileCompletedEventArgs e)
         {
             if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
             {

@@ -6,9 +6,8 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Documents;
 using System.Windows.Input;
-using System.Bll;
 using AppControls;
-using FenraTo.Report.QueryData.ClientwiseDetails.GlobalReports.NetPosition;
+using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition;
 using FenraTo.LDErrorWriter;
 
 using System.Windows.Markup;
@@ -244,7 +243,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         /// user's output file name, in the filter criteria, then starts the upload of the selected
         /// clients.
         /// </summary>
-        private void objquery_getCashSegmentDetailsCompleted(object sender, getCashSegmentDetailsCompletedEventArgs e)
+        private void objquery_getCashSegmentDetailsCompleted(object sender, FenraTo.QueryDataProxy.getCashSegmentDetailsCompletedEventArgs e)
         {
             try
             {
@@ -318,7 +317,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         /// A bill summary is a two-step chain. This handler stores the file name from the first
         /// call, then starts the DOS bill summary report with the same criteria.
         /// </summary>
-        private void objquery_getBillsummaryInformationCompleted(object sender, getBillsummaryInformationCompletedEventArgs e)
+        private void objquery_getBillsummaryInformationCompleted(object sender, FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs e)
         {
             try
             {
@@ -339,7 +338,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
             }
         }
 
-        private void objquery_getPortfolioDosFileCompleted(object sender, getPortfolioDosFileCompletedEventArgs e)
+        private void objquery_getPortfolioDosFileCompleted(object sender, FenraTo.QueryDataProxy.getPortfolioDosFileCompletedEventArgs e)
         {
             objquery.getPortfolioDosFileCompleted -= new EventHandler<getPortfolioDosFileCompletedEventArgs>(objquery_getPortfolioDosFileCompleted);
             EnableControls(true);

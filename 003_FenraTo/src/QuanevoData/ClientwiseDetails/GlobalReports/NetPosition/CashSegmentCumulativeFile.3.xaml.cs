@@ -15,11 +15,8 @@ using Model;
 using FenraTo.LDErrorWriter;
 using System.Reflection;
 using System.Data;
-using LDMain.PrintLocal;
-using LD.Library;
 using Xceed.Wpf.Toolkit;
 using System.Globalization;
-using LDMain.SytemInfo;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 {

@@ -1,29 +1,21 @@
 using System;
-using LD.Model;
+using Model;
 using FenraTo.ReportDataProxy;
 using AppControls;
 using FenraTo.LDErrorWriter;
 using System.Reflection;
 using FenraTo.QueryDataProxy;
-using LD.Reports;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 {
     public partial class CashSegmentCumulativeFile : BaseDXWindow
     {
-        public string OptionType = string.Empty;
-        private CashSegCumulative _TransactionsScreen;
-
-        private LD.Model.CashSegmentClientEntitySC _objCashSegmentFilterCriteria;
-        private MyServiceClient objservice = new MyServiceClient(MyServiceClient.EndpointConfiguration.BasicHttpBinding_IMyService);
-        private QuanevoDataServiceClient objquery = new QuanevoDataServiceClient();
-        private string lcClientFilter;
 
         /// <summary>
         /// Handles the bill summary reply: builds the printable summary, or shows a no-data message
         /// when the reply starts with "01~". The window is closed on success and on exceptions.
         /// </summary>
-        private void objservice_getBillsummaryInformationCompleted(object sender, getBillsummaryInformationCompletedEventArgs e)
+        private void objservice_getBillsummaryInformationCompleted(object sender, FenraTo.ReportDataProxy.getBillsummaryInformationCompletedEventArgs e)
         {
             try
             {

@@ -8,11 +8,9 @@ using AppControls;
 using System.Windows.Resources;
 using System.IO;
 using TalteTra;
-using FenraTo.ComboSource;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Accordion;
 using Microsoft.CSharp.RuntimeBinder;
-using FenraTo.ClientWise;
 
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
@@ -95,7 +93,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
             catch (Exception ex)
             {
                 this.Close();
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
     }

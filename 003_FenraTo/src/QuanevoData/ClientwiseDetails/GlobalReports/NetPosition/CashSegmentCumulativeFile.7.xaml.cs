@@ -1,7 +1,7 @@
 using DevExpress.XtraReports.UI;
 using AppControls;
 using FenraTo.ReportDataProxy;
-using LDMain.Report.QueryData.ClientwiseDetails.GlobalReports.NetPosition;
+using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition;
 using System;
 using System.Windows;
 using Xceed.Wpf.Toolkit;

@@ -17,12 +17,9 @@ using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Editors;
 
-using SolvoRa.Report.LDRptEngine;
 
 using Microsoft.Win32;
 using FenraTo.LDErrorWriter;
-using LDAddon.bll;
-using FenraTo.QuanevoData.ClientwiseDetails.ClientwiseMarkup;
 
 using Model;
 using DevExpress.Xpf.Docking;

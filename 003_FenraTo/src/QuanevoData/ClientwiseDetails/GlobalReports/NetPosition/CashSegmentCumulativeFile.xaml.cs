@@ -9,12 +9,11 @@ using Model;
 using System.IO;
 using DevExpress.XtraReports.UI;
 using FenraTo.MainReport;
-using LDMain.Web.Reports;
 using FenraTo.ReportDataProxy;
 using FenraTo.LDErrorWriter;
 using AppControls;
-using LDMain.Web.Reports.QuanevoData;
-using LDMain.Web.Reports.QuanevoData.GlobalReports;
+using FenraTo.QuanevoData;
+using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 {

@@ -1,15 +1,11 @@
 using System;
 using System.Linq;
 using System.Windows;
-using selleLio;
 using System.ServiceModel;
 using System.Windows.Markup;
 using System.Windows.Controls;
-using System.Windows.Xps.Packaging;
 using DevExpress.XtraReports.UI;
 using System.Windows.Documents.Serialization;
-using System.Windows.Xps.Serialization;
-using FenraTo.Licensing;
 using DevExpress.Xpf.Docking;
 using DevExpress.XtraPrinting.Native;
 using System.Windows.Interop;
@@ -19,13 +15,10 @@ using DevExpress.Xpf.PdfViewer;
 using DevExpress.Office.Utils;
 using DevExpress.Pdf;
 using System.Windows.Forms;
-using FenraTo.Report.QueryData.Global;
-using AldeRia.Web;
 using Microsoft.VisualBasic.FileIO;
-using AldeRia.bll;
 using System.ServiceModel.Channels;
 using System.ServiceModel.Security;
-using FenraTo.Report.QueryData.ClientwiseDetails.GlobalReports.NetPosition;
+using AppControls;
 
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
