@@ -16,7 +16,6 @@ namespace FenraTo.MainReports
 {
     public partial class FinanceScreen : BaseControl, IBaseControl
     {
-        List<getClientlisttable> _listAccounts = new List<getClientlisttable>();
 
         /// <summary>
         /// Checks run as one else-if chain, so only the first failing rule sets the message, and
@@ -26,7 +25,7 @@ namespace FenraTo.MainReports
         /// criteria is not index 3. The date check below runs after the chain, and only if nothing
         /// failed.
         /// </summary>
-        public override string CheckValidations()
+        public string CheckValidations()
         {
             string input = null;
 
@@ -160,86 +159,9 @@ namespace FenraTo.MainReports
             return input;
         }
 
-        /// <summary>
-        /// Backspace clears the whole selection instead of deleting one character, and closes the
-        /// popup so the list does not reopen on the old value.
-        /// </summary>
-        private void ComboKeyDown(object sender, KeyEventArgs e)
-        {
-            ComboBoxEdit cmb = (ComboBoxEdit)sender;
-            switch (e.Key)
-            {
-                case Key.Return:
-                    e.Handled = true;
-                    MoveFocusTraversal(e);
-                    break;
-                case Key.Back:
-                    cmb.ClosePopup();
-                    cmb.EditValue = null;
-                    cmb.SelectedItem = null;
-                    cmb.EditText = "";
-                    e.Handled = true;
-                    break;
-            }
-        }
 
-        /// <summary>
-        /// Return moves focus only when the lookup has a value and no error state; otherwise the
-        /// key passes through and focus stays put.
-        /// </summary>
-        private void LookUpKeyDown(object sender, KeyEventArgs e)
-        {
-            MyLookUp cmb = (MyLookUp)sender;
-            switch (e.Key)
-            {
-                case Key.Return:
-                    if (cmb.GetErrorState()) break;
-                    if (cmb.EditValue == null) break;
-                    e.Handled = true;
-                    this.MoveFocusTraversal(e);
-                    break;
-                case Key.Back:
-                    cmb.EditValue = null;
-                    cmb.SelectedItem = null;
-                    cmb.EditText = "";
-                    e.Handled = true;
-                    break;
-            }
-        }
 
-        /// <summary>
-        /// Entire Branch is offered only for a branch whose TWAREHOUSE is "M". For any other branch
-        /// it is hidden and unchecked, so a hidden box never stays checked.
-        /// </summary>
-        void leBranch_PopupClosed(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
-        {
-            getBranchmaster _branch = leBranch.SelectedItem as getBranchmaster;
-            if (_branch != null)
-            {
-                if (_branch.TWAREHOUSE.ToString() == "M")
-                {
-                    chkEntireBranch.Visibility = System.Windows.Visibility.Visible;
-                }
-                else
-                {
-                    chkEntireBranch.Visibility = System.Windows.Visibility.Hidden;
-                    chkEntireBranch.IsChecked = false;
-                }
-            }
-        }
 
-        private void leBranch_KeyDown(object sender, KeyEventArgs e)
-        {
-            switch (e.Key)
-            {
-                case Key.Back:
-                    leBranch.EditValue = null;
-                    leBranch.EditText = "";
-                    leBranch.SelectedItem = null;
-                    e.Handled = true;
-                    break;
-            }
-        }
 
         /// <summary>
         /// Index 3 is the default segment; the segment items come from elsewhere.
@@ -310,7 +232,7 @@ namespace FenraTo.MainReports
             txtFinal.EditValue = 0;
         }
 
-        public override void FocusOnTop()
+        public void FocusOnTop()
         {
             base.FocusOnTop();
             refreshData();
@@ -334,76 +256,7 @@ namespace FenraTo.MainReports
         {
         }
 
-        /// <summary>
-        /// Index 4 (ledger with date) is the only case that turns on Include DP Balance and enables
-        /// both date pickers. Index 0 disables the whole date criteria group.
-        /// </summary>
-        void cboCriteriaType_SelectedIndexChanged_1(object sender, RoutedEventArgs e)
-        {
-            switch (cboFamilyCriteriaType.SelectedIndex)
-            {
-                case 0:
-                    lytgDateCriteria.IsEnabled = false;
-                    lblIncldeDPBalance.Visibility = Visibility.Hidden;
-                    chkIncldeDPBalance.IsChecked = false;
-                    dtFrom.IsEnabled = true;
-                    dtTo.IsEnabled = true;
-                    break;
-                case 1:
-                    lytgDateCriteria.IsEnabled = true;
-                    lblIncldeDPBalance.Visibility = Visibility.Hidden;
-                    chkIncldeDPBalance.IsChecked = false;
-                    dtFrom.IsEnabled = false;
-                    dtTo.IsEnabled = false;
-                    break;
-                case 2:
-                    lytgDateCriteria.IsEnabled = true;
-                    lblIncldeDPBalance.Visibility = Visibility.Hidden;
-                    chkIncldeDPBalance.IsChecked = false;
-                    dtFrom.IsEnabled = false;
-                    dtTo.IsEnabled = false;
-                    break;
-                case 3:
-                    lytgDateCriteria.IsEnabled = true;
-                    lblIncldeDPBalance.Visibility = Visibility.Hidden;
-                    chkIncldeDPBalance.IsChecked = false;
-                    dtFrom.IsEnabled = false;
-                    dtTo.IsEnabled = false;
-                    break;
-                case 4:
-                    lytgDateCriteria.IsEnabled = true;
-                    lblIncldeDPBalance.Visibility = Visibility.Collapsed;
-                    chkIncldeDPBalance.IsChecked = true;
-                    dtFrom.IsEnabled = true;
-                    dtTo.IsEnabled = true;
-                    break;
-            }
-        }
 
-        /// <summary>
-        /// Checking shows the criteria layout items and clears the branch. Items 5 and 7 stay
-        /// visible but disabled. Unchecking falls back to the first branch.
-        /// </summary>
-        void chkEntireBranch_Checked(object sender, RoutedEventArgs e)
-        {
-            if (chkEntireBranch.IsChecked == true)
-            {
-                leBranch.SelectedIndex = -1;
-                layoutItem17.Visibility = Visibility.Visible;
-                layoutItem9.Visibility = Visibility.Visible;
-                layoutItem6.Visibility = Visibility.Visible;
-                layoutItem5.Visibility = Visibility.Visible;
-                layoutItem7.Visibility = Visibility.Visible;
-                layoutItem5.IsEnabled = false;
-                layoutItem7.IsEnabled = false;
-            }
-            else
-            {
-                leBranch.SelectedIndex = 0;
-                leBranch.IsEnabled = true;
-            }
-
-        }
 
         private void navCrudOk_BtnBackClicked(object sender, RoutedEventArgs e)
         {
@@ -464,49 +317,8 @@ namespace FenraTo.MainReports
             }
         }
 
-        /// <summary>
-        /// For every criteria choice the branch is reset to the first entry. Items 5 and 7 are
-        /// disabled only for index 4.
-        /// </summary>
-        void cboCriteriaType_SelectedIndexChanged(object sender, RoutedEventArgs e)
-        {
-            switch (cboFamilyCriteriaType.SelectedIndex)
-            {
-                case 0:
-                    dtFrom.IsEnabled = true;
-                    dtTo.IsEnabled = true;
-                    leBranch.SelectedIndex = 0;
-                    layoutItem5.IsEnabled = true;
-                    layoutItem7.IsEnabled = true;
-                    break;
-                case 1:
-                case 2:
-                case 3:
-                    dtFrom.IsEnabled = false;
-                    dtTo.IsEnabled = false;
-                    leBranch.SelectedIndex = 0;
-                    layoutItem5.IsEnabled = true;
-                    layoutItem7.IsEnabled = true;
-                    break;
-                case 4:
-                    dtFrom.IsEnabled = true;
-                    dtTo.IsEnabled = true;
-                    leBranch.SelectedIndex = 0;
-                    layoutItem5.IsEnabled = false;
-                    layoutItem7.IsEnabled = false;
-                    break;
-            }
-        }
 
-        void chkQueryFilter_Loaded(object sender, RoutedEventArgs e)
-        {
-            laygrpSelectionCriteria.Visibility = ((CheckEdit)sender).IsChecked == false ? Visibility.Collapsed : Visibility.Visible;
-        }
 
-        void chkQueryFilter_EditValueChanged(object sender, EditValueChangedEventArgs e)
-        {
-            laygrpSelectionCriteria.Visibility = ((CheckEdit)sender).IsChecked == false ? Visibility.Collapsed : Visibility.Visible;
-        }
 
         void navCrudOk_BtnCloseClicked(object sender, RoutedEventArgs e)
         {
@@ -516,18 +328,7 @@ namespace FenraTo.MainReports
                 ParentWindow.ProcessNavigation((int)_page);
         }
 
-        /// <summary>
-        /// Changing the sort re-runs the report only while the results page is showing; on the
-        /// criteria page it does nothing.
-        /// </summary>
-        void cboSorting_SelectedIndexChanged(object sender, RoutedEventArgs e)
-        {
-            if (laygrpMain.Items[1].Visibility == Visibility.Visible) onClickOk();
-        }
 
-        void cboFinyear_SelectedIndexChanged(object sender, RoutedEventArgs e)
-        {
-        }
 
         /// <summary>
         /// RECORDNUMBER of the account last shown, set from the code combo or from the typed code.
@@ -553,47 +354,7 @@ namespace FenraTo.MainReports
                                     new System.Windows.Input.KeyGesture(System.Windows.Input.Key.Down, System.Windows.Input.ModifierKeys.Shift),
                             }));
 
-        private void txtAccCode_SelectedIndexChanged(object sender, RoutedEventArgs e)
-        {
-            getClientlisttable scriptData = txtAccCode.SelectedItem as getClientlisttable;
-            if (scriptData != null)
-            {
-                txtAccCodeZoom.EditValue = scriptData.OOWNCODE;
-                txtAccName.EditValue = scriptData.CCLIENT1;
-                _currRecord = scriptData.RECORDNUMBER;
-            }
-            else
-            {
-                txtAccCodeZoom.Text = "";
-                txtAccName.Text = "";
-            }
-        }
 
-        /// <summary>
-        /// The typed code is matched against the loaded accounts with both sides trimmed, so " A1 "
-        /// finds "A1". The first match wins. An empty box is ignored, and an unknown code clears
-        /// the fields and shows an error.
-        /// </summary>
-        private void txtAccCodeZoom_LostFocus(object sender, RoutedEventArgs e)
-        {
-            if (txtAccCodeZoom.Text.Length != 0)
-            {
-                string tcAccountCode = txtAccCodeZoom.EditValue.ToString();
-                IEnumerable<getClientlisttable> acc = (from p in _listAccounts where p.OOWNCODE.Trim().Equals(tcAccountCode.Trim()) select p);
-                if (acc.Any())
-                {
-                    txtAccCode.EditValue = tcAccountCode;
-                    txtAccName.EditValue = acc.First().CCLIENT1;
-                    _currRecord = acc.First().RECORDNUMBER;
-                }
-                else
-                {
-                    txtAccCode.Text = "";
-                    txtAccName.Text = "";
-                    System.Windows.MessageBox.Show("Please Enter a valid account code", "LD Exch", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error);
-                }
-            }
-        }
 
         /// <summary>
         /// The closing-balance check applies only when paging away from record 0. The ledger is
@@ -699,42 +460,6 @@ namespace FenraTo.MainReports
             dataProxyMain.GetFinanceAccBalanceFilteredAsync(credientials);
         }
 
-        /// <summary>
-        /// Column 15 holds the DR/CR marker. With a filter active, each DR row adds 1 and each CR
-        /// row adds 2. A single DR row gives 1 and a single CR row gives 2; totals other than 1 or
-        /// 2 leave both formats on. With no filter the total stays 0.
-        /// </summary>
-        void gridFinanceStatement_FilterChanged(object sender, RoutedEventArgs e)
-        {
-            int _credeb = 0;
-            IEnumerable<DataRow> result = (this.gridFinanceStatement.ItemsSource as System.Collections.IEnumerable ?? new DataRow[0]).Cast<DataRow>();
-            if (this.gridFinanceStatement.FilterString != "")
-            {
-                result = result.Where(p => p.ItemArray[15].ToString() == "DR" || p.ItemArray[15].ToString() == "CR");
-                foreach (DataRow item in result)
-                {
-                    _credeb += item.ItemArray[15].ToString() == "DR" ? 1 : 2;
-                }
-            }
-            // Both formats and their fills are restored first, so only the matching case below
-            // switches one of them.
-            DrFormat.Enabled = true;
-            CrFormat.Enabled = true;
-            // ConditionalFormats indexes 1 and 2 are paired with the DR and CR formats below.
-            dgvFinancialStatement.ConditionalFormats[1].PredefinedFormatName = "Light Red Fill";
-            dgvFinancialStatement.ConditionalFormats[2].PredefinedFormatName = "Light Red Fill";
-            switch (_credeb)
-            {
-                case 1:
-                    DrFormat.Enabled = false;
-                    dgvFinancialStatement.ConditionalFormats[1].PredefinedFormatName = "Light Red Fill + Dark Red Text + Bold + Italic";
-                    break;
-                case 2:
-                    CrFormat.Enabled = false;
-                    dgvFinancialStatement.ConditionalFormats[2].PredefinedFormatName = "Light Red Fill + Dark Red Text + Bold + Italic";
-                    break;
-            }
-        }
 
         private void cboCompanies_SelectedTextChanged(object sender, EventArgs e)
         {
@@ -762,15 +487,6 @@ namespace FenraTo.MainReports
             txtOpeningAmt.EditValue = _accLedgerData.fiOpenBalance;
         }
 
-        private void gridFinanceStatement_KeyUp(object sender, KeyEventArgs e)
-        {
-            if (e.Key == Key.Enter)
-            {
-                // Enter reuses the double-click path with null arguments, because that handler
-                // reads neither argument.
-                gridFinanceStatement_MouseDoubleClick(null, null);
-            }
-        }
 
         private void gridFinanceStatement_MouseDoubleClick(object sender, System.Windows.Input.MouseButtonEventArgs e)
         {
@@ -781,16 +497,5 @@ namespace FenraTo.MainReports
             _AppLoader.LoadLDDialogWin(_page);
         }
 
-        void dgvFinancialStatement_RowDoubleClick(object sender, DevExpress.Xpf.Grid.RowDoubleClickEventArgs e)
-        {
-            // Only a focused data row opens the transaction view; a double click off a row does
-            // nothing.
-            DataRow _selRow = dgvFinancialStatement.GetFocusedRow() as DataRow;
-            if (_selRow != null)
-            {
-                _AppLoader.LoadLDDialogWin(AppEnums.Pages.Day2DayFinanceTransaction, AppEnums.DayEntryMode.View);
-            }
-
-        }
     }
 }
