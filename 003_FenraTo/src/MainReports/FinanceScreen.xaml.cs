@@ -83,7 +83,6 @@ namespace FenraTo.MainReports
         bool lSearchDone = false;
         bool isZoomWind = false;
         FinancePrint objFinPrint = null;
-        LDSearchWindow frmSearch = null;
         bool lOkClicked = false;
         string tcClientCode = string.Empty;
         bool tlStockexchange = false;

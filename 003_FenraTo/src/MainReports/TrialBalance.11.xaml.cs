@@ -332,7 +332,7 @@ namespace FenraTo.MainReports
             {
                 // Errors here are logged instead of shown, because a message box would interrupt a
                 // selection change.
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         public void GetOutputType()

@@ -31,7 +31,7 @@ namespace FenraTo.MainReport.PLStatement
             }
             catch (Exception ex)
             {
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
 
         }
@@ -284,7 +284,7 @@ namespace FenraTo.MainReport.PLStatement
             }
             catch (Exception ex)
             {
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -297,7 +297,7 @@ namespace FenraTo.MainReport.PLStatement
             }
             catch (Exception ex)
             {
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
         private void chkPrvYear_Checked(object sender, RoutedEventArgs e)
