@@ -271,7 +271,7 @@ namespace FenraTo.MainReport
                 dtxtTrans.DateTime = dtxtRev.DateTime = System.DateTime.Now;
                 BtnBasic.ShowPrint = false;
                 mOptionHistory = new AddonServiceClient();
-                mOptionHistory.GetFirmMasterCompleted += new EventHandler<GetFirmMasterCompletedEventArgs>(mOptionHistory_GetFirmMasterCompleted);
+                mOptionHistory.GetFirmMasterCompleted += new EventHandler<FenraTo.AddonProxy.GetFirmMasterCompletedEventArgs>(mOptionHistory_GetFirmMasterCompleted);
                 mOptionHistory.GetFirmMasterAsync("");
                 IsLoading = true;
             }
@@ -329,7 +329,7 @@ namespace FenraTo.MainReport
                 dtxtStart.DateTime = startDate;
                 BtnBasic.ShowPrint = false;
                 mOptionHistory = new AddonServiceClient();
-                mOptionHistory.GetFirmMasterCompleted += new EventHandler<GetFirmMasterCompletedEventArgs>(mOptionHistory_GetFirmMasterCompleted);
+                mOptionHistory.GetFirmMasterCompleted += new EventHandler<FenraTo.AddonProxy.GetFirmMasterCompletedEventArgs>(mOptionHistory_GetFirmMasterCompleted);
                 // Only brSEBIInspec2753 asks the firm master service with "Scrip"; the other two
                 // options in this group pass an empty string.
                 mOptionHistory.GetFirmMasterAsync(tcOption.Equals("brSEBIInspec2753") ? "Scrip" : "");

@@ -382,14 +382,14 @@ namespace FenraTo.MainReport
         /// Fills the firm picker. For the 2753 report it also fills the exchange picker and the
         /// three charge-code pickers from the extra data in ScripExcep.
         /// </summary>
-        void mOptionHistory_GetFirmMasterCompleted(object sender, GetFirmMasterCompletedEventArgs e)
+        void mOptionHistory_GetFirmMasterCompleted(object sender, FenraTo.AddonProxy.GetFirmMasterCompletedEventArgs e)
         {
 
             IsLoading = false;
             // Reset before decoding so a failed call leaves an empty list rather than the firms
             // from an earlier load.
             _lstFirm = new List<GetFirmMaster>();
-            mOptionHistory.GetFirmMasterCompleted -= new EventHandler<GetFirmMasterCompletedEventArgs>(mOptionHistory_GetFirmMasterCompleted);
+            mOptionHistory.GetFirmMasterCompleted -= new EventHandler<FenraTo.AddonProxy.GetFirmMasterCompletedEventArgs>(mOptionHistory_GetFirmMasterCompleted);
             if (DeCompressor.ErrorHandle(e.Error))
             {
                 if (DeCompressor.Execute(e.Result, out _lstFirm, true))

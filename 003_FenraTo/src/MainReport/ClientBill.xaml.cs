@@ -37,6 +37,7 @@ using System.ComponentModel;
 using System.Reflection;
 using DevExpress.XtraPrinting.BarCode;
 using FenraTo.QuanevoData.ClientwiseDetails.Transactions;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.MainReport
 {

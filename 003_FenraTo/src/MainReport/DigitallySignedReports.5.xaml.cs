@@ -584,7 +584,7 @@ namespace FenraTo.MainReport
             // only the approved and liquid options still depend on the selection.
             tcInitialMarginParam.NPrintTrans = tcInitialMarginParam.NPrintNetOSSumm = tcInitialMarginParam.NPrintBullBear = tcInitialMarginParam.NPrintSripSpan = 1;
             _ReportDataProxy = ServiceFactory.CreateMyReportsClient();
-            _ReportDataProxy.getDosInitialmarginCompleted += new EventHandler<getDosInitialmarginCompletedEventArgs>(_ReportDataProxy_getDosInitialmarginCompleted);
+            _ReportDataProxy.getDosInitialmarginCompleted += new EventHandler<FenraTo.ReportDataProxy.getDosInitialmarginCompletedEventArgs>(_ReportDataProxy_getDosInitialmarginCompleted);
             IsLoading = true;
             // The completion handler is attached before this call goes out.
             _ReportDataProxy.getDosInitialmarginAsync(tcInitialMarginParam, "INTIMAR", 1, 4, "", null);

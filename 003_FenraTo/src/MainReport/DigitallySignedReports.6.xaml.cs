@@ -26,7 +26,7 @@ namespace FenraTo.MainReport
     public partial class DigitallySignedReports : BaseControl
     {
         #region Declaration       
-        private void _ReportDataProxy_getDosInitialmarginCompleted(object sender, getDosInitialmarginCompletedEventArgs e)
+        private void _ReportDataProxy_getDosInitialmarginCompleted(object sender, FenraTo.ReportDataProxy.getDosInitialmarginCompletedEventArgs e)
         {
             IsLoading = false;
            

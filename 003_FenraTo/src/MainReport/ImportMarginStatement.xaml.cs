@@ -945,7 +945,7 @@ namespace FenraTo.MainReport
                 UploadProgressBar.Items.Add(new DevExpress.Xpf.Controls.ItemInfo(lcUploadFile, filestream));
 			   // The upload handler URL comes from the service URL by replacing "/service1.svc".
 			   // If that text is absent, the URL is used unchanged.
-			   UploadProgressBar.WebHandlerUri = new Uri(((App)(Application.Current)).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
+			   UploadProgressBar.WebHandlerUri = new Uri(((FenraTo.App)(Application.Current)).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
 
                 UploadProgressBar.UploadError += new EventHandler<UploadErrorEventArgs>(UploadProgressBar_UploadError);
                 UploadProgressBar.FileUploadCompleted += UploadProgressBar_FileUploadCompleted;
@@ -1254,7 +1254,7 @@ namespace FenraTo.MainReport
                 {
                     // After PTST import, the user may save the returned zip. The zip bytes come
                     // from the reply and are not requested again.
-                    ConfirmationWindow cw = new ConfirmationWindow("Would you Wish To Download DAT File ?", "Confirmation Window");
+                    FenraTo.ConfirmationWindow cw = new FenraTo.ConfirmationWindow("Would you Wish To Download DAT File ?", "Confirmation Window");
                     cw.WorkDone += delegate(bool paraFlag)
                     {
                         if (paraFlag)

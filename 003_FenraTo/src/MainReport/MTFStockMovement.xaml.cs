@@ -18,6 +18,7 @@ using FenraTo.QueryDataProxy;
 using DevExpress.Xpf.Grid;
 using FenraTo.MainReportProxy;
 using DevExpress.Data.Filtering;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.MainReport
 {

@@ -20,6 +20,7 @@ using FenraTo.DayToDayProxy;
 using System.IO;
 using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
+using ButtonType = AppControls.ButtonType;
 
 
 //MainReports->Stock Register//
@@ -565,7 +566,7 @@ namespace FenraTo.MainReport
 
             // Throws if no pool-transaction item is selected. The load handler selects index 1, so
             // the combo needs at least two items from the service.
-            _PoolTransaction = ((tblld)cboIncludePooTrans.SelectedItem).Str1;
+            _PoolTransaction = ((Model.tblld)cboIncludePooTrans.SelectedItem).Str1;
             return true;
         }
 
@@ -1058,9 +1059,9 @@ namespace FenraTo.MainReport
             chkentireBranch.Checked -= new RoutedEventHandler(chkentireBranch_Checked);
             chkentireClient.Checked -= new RoutedEventHandler(chkentireClient_Checked);
             chkentireDP.Checked -= new RoutedEventHandler(chkentireDP_Checked);
-            leBranchCode.PopupClosed -= new ClosePopupEventHandler(leBranchCode_PopupClosed);
-            leDPCodeDPID.PopupClosed -= new ClosePopupEventHandler(leDPCodeDPID_PopupClosed);
-            leScripCode.PopupClosed -= new ClosePopupEventHandler(leScripCode_PopupClosed);
+            leBranchCode.PopupClosed -= new DevExpress.Xpf.Editors.ClosePopupEventHandler(leBranchCode_PopupClosed);
+            leDPCodeDPID.PopupClosed -= new DevExpress.Xpf.Editors.ClosePopupEventHandler(leDPCodeDPID_PopupClosed);
+            leScripCode.PopupClosed -= new DevExpress.Xpf.Editors.ClosePopupEventHandler(leScripCode_PopupClosed);
             lbClientcode.Click -= new RoutedEventHandler(ClientCodeLoad_Click);
             leClientCode.KeyDown -= new KeyEventHandler(ClientCodeLoad_KeyDown);
             vZipFileName = ListFileName = _DpCode = _DPID = _BranchName = _ScripName = _ClientCode = _Scripcode = 

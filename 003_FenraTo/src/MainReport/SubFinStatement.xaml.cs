@@ -20,6 +20,7 @@ using FenraTo.AddonProxy;
 using FenraTo.CustomControl;
 using FenraTo.ReportProgressDuplexProxy;
 using DevExpress.Xpf.Editors;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.MainReport
 {

@@ -2550,5 +2550,13 @@ namespace FenraTo.MainReport.DebitCreditNote
         }
 
         #endregion
+
+        /// <summary>
+        /// One entry of the filter combo; FilterData is the text shown and compared.
+        /// </summary>
+        public class FilterCrit
+        {
+            public string FilterData { get; set; }
+        }
     }
 }

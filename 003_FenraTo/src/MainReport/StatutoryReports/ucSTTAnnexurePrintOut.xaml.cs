@@ -21,6 +21,7 @@ using DevExpress.Utils;
 using DevExpress.Printing;
 using DevExpress.Xpf.Printing;
 using TalteTra;
+using ConfigurationManager = System.Configuration.ConfigurationManager;
 
 namespace FenraTo.MainReport.StatutoryReports
 {

@@ -306,8 +306,8 @@ namespace FenraTo.MainReport.TransactionBook
                                 // A new client replaces mClient. The -= before += keeps the
                                 // handler from being attached twice.
                                 mClient = ServiceFactory.CreateMainReportsClient();
-                                mClient.getBrokerageCompleted -= new EventHandler<getBrokerageCompletedEventArgs>(mClient_getBrokerageCompleted);
-                                mClient.getBrokerageCompleted += new EventHandler<getBrokerageCompletedEventArgs>(mClient_getBrokerageCompleted);
+                                mClient.getBrokerageCompleted -= new EventHandler<FenraTo.MainReportProxy.getBrokerageCompletedEventArgs>(mClient_getBrokerageCompleted);
+                                mClient.getBrokerageCompleted += new EventHandler<FenraTo.MainReportProxy.getBrokerageCompletedEventArgs>(mClient_getBrokerageCompleted);
                                 // Each level number is sent with its matching label: 1 Settlement,
                                 // 3 Terminal, 5 Scrip, 4 Client. Keep these pairs together when
                                 // editing. All four completions arrive through the one

@@ -246,7 +246,7 @@ namespace FenraTo.MainReport.TransactionBook
                         mStrFilter = "And Substr(Ldfibs.Code, 1, 2) = '" + mstrFilterCod + "' And (ascii(substr(Ldfibs.fibsacct, 1,1)) < 65 or ascii(substr(Ldfibs.fibsacct, 1,1)) > 90)";
                     else
                         mStrFilter = "And Substr(Ldfibs.Code, 1, 2) = '" + mstrFilterCod + "' And Ldfibs.fibsacct like '" + mBolFiller.Replace("'", "''") + "%' ";
-                    _AddonProxy.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                    _AddonProxy.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                     _AddonProxy.getClientlisttableAsync(mDatabaseid, mCommandType, "Ldfibs", "Fibsacct1", mStrFilter, "", "Oracle", "Button");
                     mClientSearch.GridControl.ShowLoadingPanel = true;
                 }
@@ -254,7 +254,7 @@ namespace FenraTo.MainReport.TransactionBook
                 {
                     if (mBolFiller == "All")
                         mStrFilter = "";
-                    _AddonProxy.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                    _AddonProxy.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                     _AddonProxy.getClientlisttableAsync(mDatabaseid, mCommandType, "Ldfibs", "Fibsacct1", mStrFilter, "", "Button", null);
                     mClientSearch.GridControl.ShowLoadingPanel = true;
                 }

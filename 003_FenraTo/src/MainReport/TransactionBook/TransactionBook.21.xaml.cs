@@ -176,7 +176,7 @@ namespace FenraTo.MainReport.TransactionBook
                 mClient.FoTradeconfirmationCompleted -= new EventHandler<FoTradeconfirmationCompletedEventArgs>(mClient_FoTradeconfirmationCompleted);
                 mClient.getInterSettleDeliveryCompleted -= new EventHandler<getInterSettleDeliveryCompletedEventArgs>(mClient_getInterSettleDeliveryCompleted);
                 mClient.AutoholdsettlementinstructionCompleted -= new EventHandler<AutoholdsettlementinstructionCompletedEventArgs>(mClient_AutoholdsettlementinstructionCompleted);
-                mClient.getBrokerageCompleted -= new EventHandler<getBrokerageCompletedEventArgs>(mClient_getBrokerageCompleted);
+                mClient.getBrokerageCompleted -= new EventHandler<FenraTo.MainReportProxy.getBrokerageCompletedEventArgs>(mClient_getBrokerageCompleted);
                 mClient.SaveDematReqRegisterCompleted -= new EventHandler<SaveDematReqRegisterCompletedEventArgs>(mClient_SaveDematReqRegisterCompleted);
 
                 // The type is fully qualified because getDosBasketCompletedEventArgs exists in
