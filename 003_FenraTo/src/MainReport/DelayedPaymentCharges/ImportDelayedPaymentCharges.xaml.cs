@@ -6,6 +6,7 @@ using System.Windows.Input;
 using System.Globalization;
 using System.IO;
 using Microsoft.Win32;
+using OpenFileDialog = Microsoft.Win32.OpenFileDialog;
 using FenraTo.MainReportProxy;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Editors;
