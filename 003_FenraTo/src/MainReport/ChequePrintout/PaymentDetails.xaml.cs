@@ -519,8 +519,8 @@ namespace FenraTo.MainReport.ChequePrintout
                 List<string> FilePath = e.FilePath;
                 if (!string.IsNullOrWhiteSpace(e.vBatchResult))
                     MyMessageHelper.ShowMessage(e.vBatchResult, null);
-                Result result = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.YesNo);
-                if (result == Result.Yes)
+                ErrorWindow.Result result = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.YesNo);
+                if (result == ErrorWindow.Result.Yes)
                 {
                     SaveFileDialog fileDialog = new SaveFileDialog();
                     fileDialog.DefaultExt = "*.zip";
@@ -536,8 +536,8 @@ namespace FenraTo.MainReport.ChequePrintout
                         writer.Write(saveLst.ZipStream);
                         writer.Close();
 
-                        Result res = MessageHelper.Show("Payment Detail File " + FileName + " Downloaded Successfully ", "Saved Completed", MsgBoxBtnType.OkCancel);
-                        if (res == Result.Cancel)
+                        ErrorWindow.Result res = MessageHelper.Show("Payment Detail File " + FileName + " Downloaded Successfully ", "Saved Completed", MsgBoxBtnType.OkCancel);
+                        if (res == ErrorWindow.Result.Cancel)
                             DeCompressor.UnZipFileOpen(fileDialog.FileName);
                         #region Memory Claener
                         writer = null;
@@ -908,8 +908,8 @@ namespace FenraTo.MainReport.ChequePrintout
                     getQuery = "Do you want to Print RTGS Letter?";
                 else if (cboSlctOtput.SelectedItem.ToString() == "Window Preview")
                     getQuery = "Do you want to Open Preview?";
-                Result result = MessageHelper.Show(getQuery, "Payment Details", MsgBoxBtnType.YesNoCancel);
-                if (result == Result.Yes)
+                ErrorWindow.Result result = MessageHelper.Show(getQuery, "Payment Details", MsgBoxBtnType.YesNoCancel);
+                if (result == ErrorWindow.Result.Yes)
                 {
                     List<PaymentDetailsSC> lstCode;
                     if (cboSlctOtput.SelectedItem.ToString() != "Window Preview" && cboSlctOtput.SelectedItem.ToString() != "Covering Letter" && cboSlctOtput.SelectedItem.ToString() != "NEFT Letter" && cboSlctOtput.SelectedItem.ToString() != "RTGS Letter")
