@@ -43,7 +43,7 @@ namespace FenraTo.MainReport.ChequePrintout
         string lcPayrevbankcode = string.Empty;
         string _BatchReInitFileName = string.Empty;
 
-        public PaymentDetails(long BatchNumber,string tcOptionname = "",string tcBankcode="")
+        public PaymentDetails(long BatchNumber = 0,string tcOptionname = "",string tcBankcode="")
         {
             InitializeComponent();
             if (tcOptionname == "brPersonalAd2849")
