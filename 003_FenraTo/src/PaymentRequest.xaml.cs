@@ -23,6 +23,7 @@ using System.IO;
 using DevExpress.Xpf.Core;
 using FenraTo.LDErrorWriter;
 using DevExpress.Xpf.Controls;
+using xlsxver = FenraTo.AppResources;
 using Microsoft.Win32;
 using TalteTra;
 using FenraTo.ServiceReference1;
