@@ -35,6 +35,17 @@ namespace FenraTo
         }
 
         /// <summary>
+        /// The chosen file's full path, from the inner dialog.
+        /// </summary>
+        public String FileName
+        {
+            get
+            {
+                return _OpenFileDialog.FileName;
+            }
+        }
+
+        /// <summary>
         /// Returns true only when the user confirmed a file. Cancel gives false.
         /// </summary>
         public Boolean? ShowDialog()

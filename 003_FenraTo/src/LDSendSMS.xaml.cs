@@ -8,6 +8,7 @@ using System.Windows.Controls;
 using DevExpress.Utils;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Grid;
+using BLL;
 using TalteTra;
 using Model;
 using AppControls;
