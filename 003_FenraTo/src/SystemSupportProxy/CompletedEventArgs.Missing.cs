@@ -20,6 +20,22 @@ namespace FenraTo.SystemSupportProxy {
         }
     }
 
+    public class ServiceGetdatEdelwiseCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        public ServiceGetdatEdelwiseCompletedEventArgs(object[] results, System.Exception exception, bool cancelled, object userState) : 
+                base(exception, cancelled, userState) {
+            this.results = results;
+        }
+        
+        public string Result {
+            get {
+                return ((string)(this.results[0]));
+            }
+        }
+    }
+
     public class BFTransCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
         
         private object[] results;

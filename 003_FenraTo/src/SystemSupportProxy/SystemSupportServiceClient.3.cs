@@ -107,6 +107,27 @@ namespace FenraTo.SystemSupportProxy {
         {
             return base.Channel.ServiceGetdatEdelwise(startdate, enddate, option);
         }
+
+        public event System.EventHandler<ServiceGetdatEdelwiseCompletedEventArgs> ServiceGetdatEdelwiseCompleted;
+
+        public void ServiceGetdatEdelwiseAsync(System.DateTime startdate, System.DateTime enddate, string option, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
+                string mResult = null;
+                try {
+                    SystemSupportServiceClient client = ServiceFactory.CreateSystemSupportClient();
+                    mResult = client.ServiceGetdatEdelwise(startdate, enddate, option);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ServiceGetdatEdelwiseCompleted != null) {
+                        this.ServiceGetdatEdelwiseCompleted(this, new ServiceGetdatEdelwiseCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
         
         public Model.clsZipFile getExchangeBooktypeDetail() {
             return base.Channel.getExchangeBooktypeDetail();
