@@ -10,9 +10,6 @@ namespace FenraTo.MainReportProxy {
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<FenraTo.MainReportProxy.MainReportsService>, FenraTo.MainReportProxy.MainReportsService {
         
         public void ContdigitalclifilterAsync(System.DateTime tdTransactiondate, int tnAngleselection, int tnDatasessionid, string tcClientfilter, string tcClientnamefilter, string tcDigitalprovider, int tnPrintonlybounced, int tnPrintonlyFailures, string tcCashsettlementfilter, string tcFosettlementfilter, int tnIgnoreeconfirm, int tnIgnoreFamily, int tnMergecontract, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, string tcContractselfilter, int tnIgnoresubbroker, string tcFileLocation, int tnIgnoreinstitution, int tnSegment, object userState = null) {
-            if ((this.ContdigitalclifilterOperationCompleted == null)) {
-                this.ContdigitalclifilterOperationCompleted = new System.Threading.SendOrPostCallback(this.OnContdigitalclifilterOperationCompleted);
-            }
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -36,9 +33,6 @@ namespace FenraTo.MainReportProxy {
         }
 
         public void derivativescontractAsync(string tcExchangecode, string tcBooktypecode, string tcGroupName, int tnSettlement, string tcClientfilter, System.DateTime tdTransactiondate, int tnPrintbouncedcontract, int tnOnlyfailures, int tnAnglselection, bool tlContbillcombine, string tcExchangeOperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcCliinstfilter, string tcStartClientCode, string tcEndClientCode, string ReportType, List<getSettlementMaster> _SelectedSettle, string cLdParam1, string cLdParam2, string DataString, string FinancialYear, string FirmNumber, int tnIgnoreinstitution, object userState = null) {
-            if ((this.derivativescontractOperationCompleted == null)) {
-                this.derivativescontractOperationCompleted = new System.Threading.SendOrPostCallback(this.OnderivativescontractOperationCompleted);
-            }
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -65,9 +59,6 @@ namespace FenraTo.MainReportProxy {
         }
 
         public void getTrialBalanceDetailsAsync(string OptionType, object userState = null) {
-            if ((this.getTrialBalanceDetailsOperationCompleted == null)) {
-                this.getTrialBalanceDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetTrialBalanceDetailsOperationCompleted);
-            }
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -92,9 +83,6 @@ namespace FenraTo.MainReportProxy {
         }
         
         public void getFinancialsummaryAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorestartdate, int tnIgnoreExchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, string tcFirmFilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, string gcTelnoFen, string lcReportSelect, string lcBalCheck, string OptType, int tnClubotheraccounts, int tnClubmarginaccounts, string PreFinancialYear, int tnIgnoreSubBroker, object userState = null) {
-            if ((this.getFinancialsummaryOperationCompleted == null)) {
-                this.getFinancialsummaryOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetFinancialsummaryOperationCompleted);
-            }
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -119,9 +107,6 @@ namespace FenraTo.MainReportProxy {
         }
 
         public void getFinforSummaryAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, string tcFirmFilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, System.DateTime tdCashBillDate, System.DateTime tdFoBillDate, string gcTelnoFen, string lcReportSelect, string lcBalCheck, string OptType, object userState = null) {
-            if ((this.getFinforSummaryOperationCompleted == null)) {
-                this.getFinforSummaryOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetFinforSummaryOperationCompleted);
-            }
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -146,9 +131,6 @@ namespace FenraTo.MainReportProxy {
         }
         
         public void getcurrentandfuturedrcrAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, System.DateTime tdLastdate, int tnIgnoreExchange, string tcSegmentselection, string tcFirmFilter, string tcProductfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntirebranch, string tcBranchfilter, int tnEntireexchange, string tcExchangecode, string lcReportSelect, string lcBalCheck, int tnIncludeholidays, string PreFinancialYear, object userState = null) {
-            if ((this.getcurrentandfuturedrcrOperationCompleted == null)) {
-                this.getcurrentandfuturedrcrOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetcurrentandfuturedrcrOperationCompleted);
-            }
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -173,9 +155,6 @@ namespace FenraTo.MainReportProxy {
         }
 
         public void getExchangewisedrcrAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcClientfilter, string tcFirmFilter, string tcProductfilter, string tcFirstexchange, string tcSecondexchange, string tcThirdexchange, string tcFourthexchange, string tcFifthexchange, string tcSixthexchange, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntirebranch, string tcBranchFilter, int tnIgnoreSubBrok, string tnReportOutput, string PreFinancialYear, object userState = null) {
-            if ((this.getExchangewisedrcrOperationCompleted == null)) {
-                this.getExchangewisedrcrOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetExchangewisedrcrOperationCompleted);
-            }
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -200,9 +179,6 @@ namespace FenraTo.MainReportProxy {
         }
 
         public void getExchangewisedrcrDosFileAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcClientfilter, string tcFirmFilter, string tcProductfilter, string tcFirstexchange, string tcSecondexchange, string tcThirdexchange, string tcFourthexchange, string tcFifthexchange, string tcSixthexchange, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntirebranch, string tcBranchFilter, string ctxtFilename, int tnCopies, string gcTelnoFen, string lcReportSelect, string BalanceCheck, bool gcSetupDate, bool gcSetupTime, string lcReportNo, string _ChkBreakup, string lcReportType, int tnIgnoreSubBrok, string PreFinancialYear, object userState = null) {
-            if ((this.getExchangewisedrcrDosFileOperationCompleted == null)) {
-                this.getExchangewisedrcrDosFileOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetExchangewisedrcrDosFileOperationCompleted);
-            }
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -227,9 +203,6 @@ namespace FenraTo.MainReportProxy {
         }
 
         public void getMultiFirmTrialAsync(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, string tcDbfalias, string tcBackend, string tcHavingfilter, int tnGreaterthanzero, string tcMainstring, string tcSubstring, string tcProductfilter, string tcFirmFilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntirebranch, string tcBranchFilter, string tnReportOutput, string lcBalCheck, string PreFinancialYear, object userState = null) {
-            if ((this.getMultiFirmTrialOperationCompleted == null)) {
-                this.getMultiFirmTrialOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetMultiFirmTrialOperationCompleted);
-            }
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -254,9 +227,6 @@ namespace FenraTo.MainReportProxy {
         }
         
         public void getDosFileAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorestartdate, int tnIgnoreExchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, string tcFirmFilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, string tcProductcode, string ctxtFilename, int tnCopies, string gcTelnoFen, string lcReportSelect, string BalanceCheck, bool gcSetupDate, bool gcSetupTime, string lcReportNo, string ChkBreakup, string lcReportType, string PreFinancialYear, object userState = null) {
-            if ((this.getDosFileOperationCompleted == null)) {
-                this.getDosFileOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetDosFileOperationCompleted);
-            }
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;

@@ -3,6 +3,7 @@ namespace FenraTo.MainReportProxy
     using System;
     using System.Collections.Generic;
     using System.Windows;
+    using BLL;
     using Model;
 
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService

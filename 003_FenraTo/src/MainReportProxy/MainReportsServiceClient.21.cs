@@ -3,6 +3,7 @@ namespace FenraTo.MainReportProxy
     using System;
     using System.Windows;
     using Model;
+    using BLL;
 
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService
     {

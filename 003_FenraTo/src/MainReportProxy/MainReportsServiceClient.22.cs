@@ -7,11 +7,6 @@ namespace FenraTo.MainReportProxy {
         /// _EmailParam until the event fires, because the background task reads it later.
         /// </summary>
         public void SendEmailAsync(Model.EmailParameter _EmailParam, object userState = null) {
-            // The callback is created once and kept for the life of the client. Later calls reuse
-            // it.
-            if ((this.onBegincom == null)) {
-                this.onBegincom = new System.Threading.SendOrPostCallback(this.OnSendEmailCompleted);
-            }
             // StartNew runs the work on a thread-pool thread, so the calling UI thread returns at
             // once. Every method below follows this same shape: do the work, catch any exception,
             // then hand both to the dispatcher.
@@ -59,9 +54,6 @@ namespace FenraTo.MainReportProxy {
         /// the exception is in Error.
         /// </summary>
         public void GetFinancialReportNameAsync(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria, object userState = null) {
-            if ((this.ongetFinancialReportName == null)) {
-                this.ongetFinancialReportName = new System.Threading.SendOrPostCallback(this.OngetFinancialReportNameCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 // Stays null when the call throws. Handlers should check Error before they use
@@ -99,9 +91,6 @@ namespace FenraTo.MainReportProxy {
         /// business layer and the service.
         /// </summary>
         public void getConfirmStatementDosFileAsync(string ClientCode, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria, Model.ConfirmStateFilterCriteria objConfirmStateFilterCriteria, object userState = null) {
-            if ((this.ongetConfirmStatementDosFile == null)) {
-                this.ongetConfirmStatementDosFile = new System.Threading.SendOrPostCallback(this.OngetConfirmStatementDosFileCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -134,9 +123,6 @@ namespace FenraTo.MainReportProxy {
         /// is null on failure.
         /// </summary>
         public void GetConfirmReportNameAsync(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss, object userState = null) {
-            if ((this.ongetConfirmReportName == null)) {
-                this.ongetConfirmReportName = new System.Threading.SendOrPostCallback(this.OngetConfirmReportNameCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 string result = null;
@@ -171,9 +157,6 @@ namespace FenraTo.MainReportProxy {
         /// many of the arguments share the types int and string.
         /// </summary>
         public void getoleBilldisplayAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, int tnIgnoreexchange, bool tlJustdownload, bool tlFullscripname, string tcClientcode, string tcOperationtype, string tcFirmValue, object userState = null) {
-            if ((this.ongetoleBilldisplay == null)) {
-                this.ongetoleBilldisplay = new System.Threading.SendOrPostCallback(this.OngetoleBilldisplayCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -228,9 +211,6 @@ namespace FenraTo.MainReportProxy {
         /// the business layer and ClientListDet on the service.
         /// </summary>
         public void ClientListDetAsync(string lcFilter, object userState = null) {
-            if ((this.onClientListDet == null)) {
-                this.onClientListDet = new System.Threading.SendOrPostCallback(this.OnClientListDetCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -262,9 +242,6 @@ namespace FenraTo.MainReportProxy {
         /// Gets the depository master. It takes no inputs apart from userState.
         /// </summary>
         public void DPIDMasterDetAsync(object userState = null) {
-            if ((this.onDPIDMasterDet == null)) {
-                this.onDPIDMasterDet = new System.Threading.SendOrPostCallback(this.OnDPIDMasterDetCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -297,9 +274,6 @@ namespace FenraTo.MainReportProxy {
         /// register.
         /// </summary>
         public void BranchMasterAsync(object userState = null) {
-            if ((this.onBranchMaster == null)) {
-                this.onBranchMaster = new System.Threading.SendOrPostCallback(this.OnBranchMasterCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -332,9 +306,6 @@ namespace FenraTo.MainReportProxy {
         /// operation is StockRegLoadData.
         /// </summary>
         public void StockRegLoadDataAsync(object userState = null) {
-            if ((this.onStockRegLoadData == null)) {
-                this.onStockRegLoadData = new System.Threading.SendOrPostCallback(this.OnStockRegLoadDataCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -366,9 +337,6 @@ namespace FenraTo.MainReportProxy {
         /// Sets the pledge-in-transit state. Besides the file, it returns a flag.
         /// </summary>
         public void SetPOATransitAsync(Model.POAStockinTransit poaStockintransit, object userState = null) {
-            if ((this.onSetPOATransit == null)) {
-                this.onSetPOATransit = new System.Threading.SendOrPostCallback(this.OnSetPOATransitCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -408,9 +376,6 @@ namespace FenraTo.MainReportProxy {
         /// Gets basket data for a transaction date and a client filter.
         /// </summary>
         public void BasketAsync(string tcExchgroupvallan, string tcClientfilter, System.DateTime tdTransactiondate, object userState = null) {
-            if ((this.onBasket == null)) {
-                this.onBasket = new System.Threading.SendOrPostCallback(this.OnBasketCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -444,9 +409,6 @@ namespace FenraTo.MainReportProxy {
         /// passed on separately in the same positions, so keep them apart.
         /// </summary>
         public void getDosBasketAsync(string tcFilename, System.DateTime tdTransactiondate, int tnFileType, int tncopies, string tcfilename, string OptionType, object userState = null) {
-            if ((this.ongetDosBasket == null)) {
-                this.ongetDosBasket = new System.Threading.SendOrPostCallback(this.OngetDosBasketCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -483,9 +445,6 @@ namespace FenraTo.MainReportProxy {
         /// Gets transaction details for one date and option type.
         /// </summary>
         public void getTransactionDetailsAsync(System.DateTime tdTransactiondate, string Optiontyp, object userState = null) {
-            if ((this.ongetTransactionDetails == null)) {
-                this.ongetTransactionDetails = new System.Threading.SendOrPostCallback(this.OngetTransactionDetailsCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -520,9 +479,6 @@ namespace FenraTo.MainReportProxy {
         /// fires.
         /// </summary>
         public void getSaudaregisterRefreshAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string Option, int tnZeroBrokerage, System.DateTime DtStartDate, System.DateTime DtEndDate, bool tlIgnoreDate, int tcselection, int tnIgnoreLMS, int tnIgnoreNRI, int tnIgnoreSEBIMTF, Model.SauRegParam _SauRegParam, object userState = null) {
-            if ((this.ongetSaudaregisterRefresh == null)) {
-                this.ongetSaudaregisterRefresh = new System.Threading.SendOrPostCallback(this.OngetSaudaregisterRefreshCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -555,9 +511,6 @@ namespace FenraTo.MainReportProxy {
         /// IsZoom is passed straight through.
         /// </summary>
         public void getDematregisterAsync(string tcSettlementfilter, string tcTransactiontype, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcScripfilter, string tcClientfilter, bool IsZoom, object userState = null) {
-            if ((this.ongetDematregister == null)) {
-                this.ongetDematregister = new System.Threading.SendOrPostCallback(this.OngetDematregisterCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -590,9 +543,6 @@ namespace FenraTo.MainReportProxy {
         /// takes the out value first. The business layer takes it last.
         /// </summary>
         public void getDosDematregisterAsync(string tcSettlementfilter, string tcTransactiontype, System.DateTime tdTransactiondate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcScripfilter, string tcClientfilter, bool IsZoom, object userState = null) {
-            if ((this.ongetDosDematregister == null)) {
-                this.ongetDosDematregister = new System.Threading.SendOrPostCallback(this.OngetDosDematregisterCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -627,9 +577,6 @@ namespace FenraTo.MainReportProxy {
         /// the caller should leave it unchanged until completion.
         /// </summary>
         public void getBrokerageAsync(System.Collections.Generic.List<Model.getSettlementMaster> _Settlement, System.DateTime tdStartdate, int tnAngleselection, string tcTransactiontype, object userState = null) {
-            if ((this.ongetBrokerage == null)) {
-                this.ongetBrokerage = new System.Threading.SendOrPostCallback(this.OngetBrokerageCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;
@@ -663,9 +610,6 @@ namespace FenraTo.MainReportProxy {
         /// positions whenever a parameter is added.
         /// </summary>
         public void getDosSaudaregisterAsync(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string tcExchBooktyp, string tcTrnsactionType, int tnFileType, int tncopies, string tcfilename, string OptionType, int tnZeroBrokerage, int tnOnlyError, object userState = null) {
-            if ((this.ongetDosSaudaregister == null)) {
-                this.ongetDosSaudaregister = new System.Threading.SendOrPostCallback(this.OngetDosSaudaregisterCompleted);
-            }
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 System.Exception error = null;
                 Model.clsZipFile result = null;

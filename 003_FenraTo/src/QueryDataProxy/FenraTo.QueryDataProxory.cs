@@ -394,7 +394,7 @@ namespace FenraTo.QueryDataProxy {
         public void getSubBrokerageAsync(string FileName, int tnEntirebranch, string tcBranchcode, int tnRegisteredsubroker, int Position, string mParamResult, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 try {
-                    this.Channel.getSubBrokerage(FileName, tnEntirebranch, tcBranchcode, tnRegisteredsubroker, Position, mParamResult);
+                    this.Channel.getSubBrokerage(FileName, tnEntirebranch, tcBranchcode, tnRegisteredsubroker, Position, ref mParamResult);
                     if ((this.getSubBrokerageCompleted != null)) {
                         this.getSubBrokerageCompleted(this, new getSubBrokerageCompletedEventArgs(null, null, false, userState));
                     }

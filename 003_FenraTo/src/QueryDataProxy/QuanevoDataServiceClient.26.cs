@@ -7,6 +7,7 @@ using System.Windows.Controls;
 using System.Windows.Documents;
 using System.Windows.Ink;
 using System.Windows.Media.Animation;
+using BLL;
 using DevExpress.Xpf.Core;
 using Model;
 using System.Security.Cryptography.X509Certificates;

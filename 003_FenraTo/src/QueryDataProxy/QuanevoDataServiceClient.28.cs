@@ -3,6 +3,7 @@ namespace FenraTo.QueryDataProxy {
     using System.Windows;
     using System.ServiceModel;
     using Model;
+    using BLL;
     using System.ServiceModel.Channels;
     
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {

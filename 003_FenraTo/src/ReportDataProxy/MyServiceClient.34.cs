@@ -303,7 +303,7 @@ namespace FenraTo.ReportDataProxy {
                         Channel = ServiceFactory.CreateMyReportsClient();
                         // Here the channel call keeps the same order as the in-process call, with
                         // the out parameter last.
-                        mResult = Channel.Liquidationletter(tnAngleselection, tnTampleteField, tcMainstring, tcSubstring, out p_Error);
+                        mResult = Channel.Liquidationletter(tnAngleselection, tnTampleteField, tcMainstring, tcSubstring, ref p_Error);
                     }
 
                 }
@@ -433,7 +433,7 @@ namespace FenraTo.ReportDataProxy {
                     else {
                         MyServiceClient Channel;
                         Channel = ServiceFactory.CreateMyReportsClient();
-                        mResult = Channel.SendLiquidationLetterMail(reportTypeName, out pResult);
+                        mResult = Channel.SendLiquidationLetterMail(reportTypeName, ref pResult);
                     }
 
                 }

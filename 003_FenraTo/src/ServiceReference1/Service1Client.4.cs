@@ -44,21 +44,21 @@ namespace FenraTo.ServiceReference1 {
             // The call returns before the request is sent. Any work that needs the KYC result has
             // to wait for a completion signal, not for this method to return.
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.LD_KYCDatatable(p_SQL, p_UserName, p_Password, p_Datastring, tcFirmnumber, tcFinancialyear, p_Error);
+                base.Channel.LD_KYCDatatable(p_SQL, p_UserName, p_Password, p_Datastring, tcFirmnumber, tcFinancialyear, ref p_Error);
             });
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void LD_DatatableAsync(byte[] p_value, string p_Error, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.LD_Datatable(p_value, p_Error);
+                base.Channel.LD_Datatable(p_value, ref p_Error);
             });
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void LD_DataSetAsync(byte[] p_value, string p_Error, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.LD_DataSet(p_value, p_Error);
+                base.Channel.LD_DataSet(p_value, ref p_Error);
             });
         }
         
@@ -85,7 +85,7 @@ namespace FenraTo.ServiceReference1 {
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void LD_GetServicetaxPayableAsync(System.DateTime tdFromdate, System.DateTime tdTodate, string tcScripcharges, string tcTrxCharges, string tcSebifees, string tcMultifirm, string tcUserid, string tcUserpass, string tcFinancialyear, string lcDataString, string tcFirmnumber, string p_Error, string p_Date, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.LD_GetServicetaxPayable(tdFromdate, tdTodate, tcScripcharges, tcTrxCharges, tcSebifees, tcMultifirm, tcUserid, tcUserpass, tcFinancialyear, lcDataString, tcFirmnumber, p_Error, p_Date);
+                base.Channel.LD_GetServicetaxPayable(tdFromdate, tdTodate, tcScripcharges, tcTrxCharges, tcSebifees, tcMultifirm, tcUserid, tcUserpass, tcFinancialyear, lcDataString, tcFirmnumber, ref p_Error, ref p_Date);
             });
         }
         
@@ -102,49 +102,49 @@ namespace FenraTo.ServiceReference1 {
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void LD_DalvezoInterfaceAsync(string p_Str, string lcDataString, string P_Msg, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.LD_DalvezoInterface(p_Str, lcDataString, P_Msg);
+                base.Channel.LD_DalvezoInterface(p_Str, lcDataString, ref P_Msg);
             });
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void DeleteLayoutAsync(string lcSqluser, string lcSQlpassword, int lnReportId, string lcReportName, string lcDataString, string p_Error, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.DeleteLayout(lcSqluser, lcSQlpassword, lnReportId, lcReportName, lcDataString, p_Error);
+                base.Channel.DeleteLayout(lcSqluser, lcSQlpassword, lnReportId, lcReportName, lcDataString, ref p_Error);
             });
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void RestoreLayoutAsync(string lcSqluser, string lcSQlpassword, int lnReportId, string lcReportName, string lcDataString, string p_Error, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.RestoreLayout(lcSqluser, lcSQlpassword, lnReportId, lcReportName, lcDataString, p_Error);
+                base.Channel.RestoreLayout(lcSqluser, lcSQlpassword, lnReportId, lcReportName, lcDataString, ref p_Error);
             });
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void LD_GetNorkomMastAsync(int tnEntireDate, int tnEntireModified, System.DateTime tdFromDate, System.DateTime tdToDate, int tnEntireBranch, string tcBrcode, int tnEntireRegion, string tcRegCode, string tcFirmnumber, string tcDatastring, string tcUserid, string tcUserpass, string tcFinancialyear, string tcXmlFileName, string p_Error, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.LD_GetNorkomMast(tnEntireDate, tnEntireModified, tdFromDate, tdToDate, tnEntireBranch, tcBrcode, tnEntireRegion, tcRegCode, tcFirmnumber, tcDatastring, tcUserid, tcUserpass, tcFinancialyear, tcXmlFileName, p_Error);
+                base.Channel.LD_GetNorkomMast(tnEntireDate, tnEntireModified, tdFromDate, tdToDate, tnEntireBranch, tcBrcode, tnEntireRegion, tcRegCode, tcFirmnumber, tcDatastring, tcUserid, tcUserpass, tcFinancialyear, tcXmlFileName, ref p_Error);
             });
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void LD_NorkomExportAsync(string p_Str, string tcFirmnumber, string lcDataString, string tcUserid, string tcUserpass, string tcFinancialyear, string P_Msg, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.LD_NorkomExport(p_Str, tcFirmnumber, lcDataString, tcUserid, tcUserpass, tcFinancialyear, P_Msg);
+                base.Channel.LD_NorkomExport(p_Str, tcFirmnumber, lcDataString, tcUserid, tcUserpass, tcFinancialyear, ref P_Msg);
             });
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void AccruedrealizedAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartvallan, int tnEndvallan, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmnumber, string tcFinancialyear, string tcDatastring, string tcUserid, string tcUserpass, string lcDataString, string tcDatacriteria, string tcExchangeoperation, string p_Error, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.Accruedrealized(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, tdStartdate, tdEnddate, tcFirmnumber, tcFinancialyear, tcDatastring, tcUserid, tcUserpass, lcDataString, tcDatacriteria, tcExchangeoperation, p_Error);
+                base.Channel.Accruedrealized(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartvallan, tnEndvallan, tdStartdate, tdEnddate, tcFirmnumber, tcFinancialyear, tcDatastring, tcUserid, tcUserpass, lcDataString, tcDatacriteria, tcExchangeoperation, ref p_Error);
             });
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void LD_PSGLInterfaceAsync(string p_Str, string tcFinancialyear, string p_Error, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.LD_PSGLInterface(p_Str, tcFinancialyear, p_Error);
+                base.Channel.LD_PSGLInterface(p_Str, tcFinancialyear, ref p_Error);
             });
         }
     }

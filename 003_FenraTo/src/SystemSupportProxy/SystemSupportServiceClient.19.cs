@@ -28,8 +28,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getProdDesc();
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 // Posting with BeginInvoke raises the completed event on the UI thread, after
                 // Execute has returned, and it is posted even when the call failed.
@@ -59,8 +59,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getScriptCode(tcOptionType, tdtransdate, out this.RoleButton);
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     // The second result is this.RoleButton as it stands when the event is raised
@@ -86,8 +86,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.SEBIMTFPos(Exch, GrCode, grName, Settlement, SaudaDate, FileName, prodCode, ScriptCode, tcOperation);
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     // mResult is a string here, unlike most requests in this file, which return a
@@ -113,8 +113,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getMarginDetails(FileName, tcBooktype);
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getMarginDetailsCompleted != null) this.getMarginDetailsCompleted(this, new getMarginDetailsCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
@@ -136,8 +136,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.CollateralDet();
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.CollateralDetCompleted != null) this.CollateralDetCompleted(this, new CollateralDetCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
@@ -162,8 +162,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getExchMaster();
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getExchMasterCompleted != null) this.getExchMasterCompleted(this, new getExchMasterCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
@@ -192,8 +192,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getClientFund(out cMemberCode, out datPath, tcExch, dtStartDate, dtEndDate, tnFileGen, tcFileName, tnIgnoreFO, tnLedgerBal);
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     // Results are ordered fund data, member code, data path; handlers read them by
@@ -217,8 +217,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.CreateDAT(lstFileName, lstFileData);
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.CreateDATCompleted != null) this.CreateDATCompleted(this, new CreateDATCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
@@ -240,8 +240,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.CreateZip(arr);
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.CreateZipCompleted != null) this.CreateZipCompleted(this, new CreateZipCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
@@ -265,8 +265,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getExchForActInAct();
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getExchForActInActCompleted != null) this.getExchForActInActCompleted(this, new getExchForActInActCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
@@ -288,8 +288,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getActInactClient();
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getActInactClientCompleted != null) this.getActInactClientCompleted(this, new getActInactClientCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
@@ -314,8 +314,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.CreateZipForActInact(lstFileName);
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.CreateZipForActInactCompleted != null) this.CreateZipForActInactCompleted(this, new CreateZipForActInactCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
@@ -343,8 +343,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.CreateKraUccfile(out lcOutFile, lstFirm, tcxmlfilename, tcExportType, tnClientSelection, tnOnlyUnexported, tnEntireBranch, tcBranchcode, tcStartClient, tcEndClient, tnIgnoreInactivecl, tnonlyModified, tlKra, tlFatca, tcClientCategory);
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     // Results are ordered export data, then the list of output files.
@@ -378,8 +378,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.InterestCalc(out vFileDetail, out GstIntDet, out JvImport, dtJournal, dtStartDate, dtEndDate, lnInterestAmt, lcSeriesCode, lcAccountCode, lnEntireBranch, lcBranchCode, lnSetOffExch, lcExchCode, lnExcludeDerivative, lnEntireFirm, lcFirmNum, lnSetOffCashAcc, lnEntireProduct, lnProductCode, lnCreditInterest, lcNarr1, lcNarr2, lcNarr3, lcNarr4, lnIgnoreFamily, lnFileGen, lnProductInterest, lcProductString, lnInterestFreq, lnIgnoreInactive, lnclearbalance, lnIgnoreMutualfund, tcBlockomgeo, tccgstaccount, tcsgstaccount, tcigstaccount, tcugstaccount, tnapplygst, tcProductcode, tcClientFilter, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname, tcServicestate, tcIncomeIntoffsetaccount, tnreceiptonrealized, tnMarkettype, tnUsePaymentstop);
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     // Results are ordered main result, file detail, GST interest detail, journal
@@ -407,8 +407,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getDetails(out this.RoleButton);
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     // The second result is read from this.RoleButton at raise time on the UI
@@ -432,8 +432,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getIntCalcFirm();
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getIntCalcFirmCompleted != null) this.getIntCalcFirmCompleted(this, new getIntCalcFirmCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
@@ -455,8 +455,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getIntCalcBranch();
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getIntCalcBranchCompleted != null) this.getIntCalcBranchCompleted(this, new getIntCalcBranchCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
@@ -478,8 +478,8 @@ namespace FenraTo.SystemSupportProxy {
                         mResult = Service.getIntCalcProduct();
                     }
                 }
-                catch (Exception _Exception) {
-                    _Exception = _Exception;
+                catch (Exception ex) {
+                    _Exception = ex;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getIntCalcProductCompleted != null) this.getIntCalcProductCompleted(this, new getIntCalcProductCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));

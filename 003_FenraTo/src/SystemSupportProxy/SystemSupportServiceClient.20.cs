@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.ServiceModel;
 using System.Windows;
+using BLL;
 using Model;
 
 namespace FenraTo.SystemSupportProxy

@@ -21,7 +21,7 @@ namespace FenraTo.SystemSupportProxy {
                     // the call goes through a new WCF client from ServiceFactory. Both paths yield
                     // the same result type, so the completed event does not show which one ran.
                     if (TwoTier){
-                        var _bllObj = new FenraTo.BLL.bllCheckSettingOption(CurrentUserObj);
+                        var _bllObj = new BLL.bllCheckSettingOption(CurrentUserObj);
                     mResult = _bllObj.getCheckSettingOptions(settingoptions, FtpPath, Email, SeverMapPath, WCFDuplexService, WCFService, AppDependencies, PortNo);
                     }else{
                         _proxy = ServiceFactory.CreateSystemSupportClient();
@@ -52,7 +52,7 @@ namespace FenraTo.SystemSupportProxy {
                 string WarningMsg = string.Empty;
                 try{
                     if (TwoTier){
-                        var _bllObj = new FenraTo.BLL.bllImportExchange(CurrentUserObj);
+                        var _bllObj = new BLL.bllImportExchange(CurrentUserObj);
                     mResult = _bllObj.getPledgeSetup(_listExpoDem, OptionName, ref WarningMsg);
                     }else{
                         _proxy = ServiceFactory.CreateSystemSupportClient();
@@ -83,7 +83,7 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 try{
                     if (TwoTier){
-                        var _bllObj = new FenraTo.BLL.bllAppWebConfig(CurrentUserObj);
+                        var _bllObj = new BLL.bllAppWebConfig(CurrentUserObj);
                         mResult = _bllObj.GetAppWebConfig(nSoftwareType, cKey);
                     }else{
                         _proxy = ServiceFactory.CreateSystemSupportClient();
@@ -111,7 +111,7 @@ namespace FenraTo.SystemSupportProxy {
                 Model.clsZipFile mResult = null;
                 try{
                     if (TwoTier){
-                        var _bllObj = new FenraTo.BLL.bllAppWebConfig(CurrentUserObj);
+                        var _bllObj = new BLL.bllAppWebConfig(CurrentUserObj);
                         mResult = _bllObj.SetAppWebConfig(UpdateDataSource);
                     }else{
                         _proxy = ServiceFactory.CreateSystemSupportClient();
