@@ -77,17 +77,7 @@ namespace FenraTo.MainReportProxy {
         /// </summary>
         private System.EventHandler<InsertDebarredEntiryCompletedEventArgs> onInsertDebarredEntiryCompleted;
         
-        /// <summary>
-        /// Handler list behind getImportPinDtlsCompleted. It is null while empty and replaced
-        /// atomically on each change.
-        /// </summary>
-        private System.EventHandler<getImportPinDtlsCompletedEventArgs> ongetImportPinDtlsCompleted;
         
-        /// <summary>
-        /// Handler list behind AutoholdsettlementinstructionCompleted. It is null while empty and
-        /// replaced atomically on each change.
-        /// </summary>
-        private System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs> onAutoholdsettlementinstructionCompleted;
         
         /// <summary>
         /// Handler list behind getInterSettleDeliveryCompleted. It is null while empty and replaced
@@ -220,59 +210,9 @@ namespace FenraTo.MainReportProxy {
         /// </summary>
         public event System.EventHandler<InsertDebarredEntiryCompletedEventArgs> InsertDebarredEntiryCompleted;
 
-        /// <summary>
-        /// Same lock-free add and remove as ProvisionalauctiondrCompleted, applied to
-        /// ongetImportPinDtlsCompleted.
-        /// </summary>
-        public event System.EventHandler<getImportPinDtlsCompletedEventArgs> getImportPinDtlsCompleted {
-            add {
-                System.EventHandler<getImportPinDtlsCompletedEventArgs> inValue = this.ongetImportPinDtlsCompleted;
-                System.EventHandler<getImportPinDtlsCompletedEventArgs> resumeValue;
-                do {
-                    resumeValue = inValue;
-                    System.EventHandler<getImportPinDtlsCompletedEventArgs> newValue = ((System.EventHandler<getImportPinDtlsCompletedEventArgs>)(System.Delegate.Combine(resumeValue, value)));
-                    inValue = System.Threading.Interlocked.CompareExchange(ref this.ongetImportPinDtlsCompleted, newValue, resumeValue);
-                }
-                    while ((object.ReferenceEquals(inValue, resumeValue) == false));
-            }
-            remove {
-                System.EventHandler<getImportPinDtlsCompletedEventArgs> inValue = this.ongetImportPinDtlsCompleted;
-                System.EventHandler<getImportPinDtlsCompletedEventArgs> resumeValue;
-                do {
-                    resumeValue = inValue;
-                    System.EventHandler<getImportPinDtlsCompletedEventArgs> newValue = ((System.EventHandler<getImportPinDtlsCompletedEventArgs>)(System.Delegate.Remove(resumeValue, value)));
-                    inValue = System.Threading.Interlocked.CompareExchange(ref this.ongetImportPinDtlsCompleted, newValue, resumeValue);
-                }
-                    while ((object.ReferenceEquals(inValue, resumeValue) == false));
-            }
-        }
+        public event System.EventHandler<getImportPinDtlsCompletedEventArgs> getImportPinDtlsCompleted;
 
-        /// <summary>
-        /// Same lock-free add and remove as ProvisionalauctiondrCompleted, applied to
-        /// onAutoholdsettlementinstructionCompleted.
-        /// </summary>
-        public event System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs> AutoholdsettlementinstructionCompleted {
-            add {
-                System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs> inValue = this.onAutoholdsettlementinstructionCompleted;
-                System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs> resumeValue;
-                do {
-                    resumeValue = inValue;
-                    System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs> newValue = ((System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs>)(System.Delegate.Combine(resumeValue, value)));
-                    inValue = System.Threading.Interlocked.CompareExchange(ref this.onAutoholdsettlementinstructionCompleted, newValue, resumeValue);
-                }
-                    while ((object.ReferenceEquals(inValue, resumeValue) == false));
-            }
-            remove {
-                System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs> inValue = this.onAutoholdsettlementinstructionCompleted;
-                System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs> resumeValue;
-                do {
-                    resumeValue = inValue;
-                    System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs> newValue = ((System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs>)(System.Delegate.Remove(resumeValue, value)));
-                    inValue = System.Threading.Interlocked.CompareExchange(ref this.onAutoholdsettlementinstructionCompleted, newValue, resumeValue);
-                }
-                    while ((object.ReferenceEquals(inValue, resumeValue) == false));
-            }
-        }
+        public event System.EventHandler<AutoholdsettlementinstructionCompletedEventArgs> AutoholdsettlementinstructionCompleted;
 
         /// <summary>
         /// Same lock-free add and remove as ProvisionalauctiondrCompleted, applied to

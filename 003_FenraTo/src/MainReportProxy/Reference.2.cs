@@ -355,8 +355,8 @@ namespace FenraTo.MainReportProxy {
             }
         }
 
-        public SaveSebiMTFshortfallCompletedEventArgs(object[] result, System.Exception error, bool cancelled) : base(error, cancelled, "") {
-            this.results = result;
+        public SaveSebiMTFshortfallCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : base(error, cancelled, userState) {
+            this.results = results;
         }
     }
 
@@ -371,8 +371,8 @@ namespace FenraTo.MainReportProxy {
             }
         }
 
-        public getproductCompletedEventArgs(object[] result, System.Exception error, bool cancelled) : base(error, cancelled, "") {
-            this.results = result;
+        public getproductCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : base(error, cancelled, userState) {
+            this.results = results;
         }
     }
     
@@ -392,7 +392,7 @@ namespace FenraTo.MainReportProxy {
         }
         public jvforReversalfinCompletedEventArgs(object[] result, System.Exception error, bool cancelled, object userState) : 
                 base(error, cancelled, "") {
-            this.results = result;
+            this.results = results;
         }
     }
 
@@ -421,7 +421,7 @@ namespace FenraTo.MainReportProxy {
         
         public getPoaInstructionsCompletedEventArgs(object[] result, System.Exception error, bool cancelled, object userState) : 
                 base(error, cancelled, "") {
-            this.results = result;
+            this.results = results;
         }
     }
 
@@ -437,7 +437,7 @@ namespace FenraTo.MainReportProxy {
         }
         public GetExchangeDetailsCompletedEventArgs(object[] result, System.Exception error, bool cancelled, object userState) : 
                 base(error, cancelled, "") {
-            this.results = result;
+            this.results = results;
         }
     }
 
@@ -454,7 +454,7 @@ namespace FenraTo.MainReportProxy {
         
         public BloombergcodeCompletedEventArgs(object[] result, System.Exception error, bool cancelled, object userState) : 
                 base(error, cancelled, "") {
-            this.results = result;
+            this.results = results;
         }
     }
 
@@ -470,7 +470,7 @@ namespace FenraTo.MainReportProxy {
       
         public cashplusfonetoutstandingpositionCompletedEventArgs(object[] result, System.Exception error, bool cancelled, object userState) : 
                 base(error, cancelled, "") {
-            this.results = result;
+            this.results = results;
         }
     }
 

@@ -18,7 +18,7 @@ namespace FenraTo.QueryDataProxy
     {
         public void getShareIODematDosFileAsync(string Clientcodes, NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 clsZipFile _Result = null;
                 Exception _Exception = null;
@@ -43,7 +43,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void getPoolDetailsAsync(Model.PoolDetailsparam param, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 clsZipFile _Result = null;
                 Exception _Exception = null;
@@ -68,7 +68,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void getPoolDetailsDosfileAsync(Model.PoolDetailsparam param, object userState)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 clsZipFile _Result = null;
                 Exception _Exception = null;
@@ -93,7 +93,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void getCashBankRefreshAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 clsZipFile _Result = null;
                 Exception _Exception = null;
@@ -118,7 +118,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void getCBankSummaryDosAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, string tcBranchcode, int tnProductcode, string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string tcCashbankName, int tncopgReportoutput, int tnEntireexchange, int tnEntirebranch, string TelnoFen, int tnEntFirm, string Firmname, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcproductDisp, string tcPrOption, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 clsZipFile _Result = null;
                 Exception _Exception = null;
@@ -144,7 +144,7 @@ namespace FenraTo.QueryDataProxy
 
         public void getCashBankSummarySCAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcOption, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter,  int tnEntireexchange, string TelnoFen, string tcCashbankName, int tnEntFirm, string Firmname, string p_XmlFileName, int tnCopies, string tcproductDisp, int tncopgReportoutput,string PreFinancialYear, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 clsZipFile _Result = null;
                 Exception _Exception = null;
@@ -173,7 +173,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void getNotionalTransferAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcRcbdlfile, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, System.DateTime tdExecutiondate, string tcFiletype, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 clsZipFile _Result = null;
                 string tcFiletoimport = string.Empty;
@@ -199,7 +199,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void getNotionalTransferDosFileAsync(string tcDepository, string tcAddress, string tcDpId, string tcFileName, string tcExchange, string tcBookType, int tnSettlement, string tcCMBPID, System.DateTime tdExecutionDate, string tcOutputFileName, int tnNoOfCopies, int tnExtraBlankLine, string tcAction, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 clsZipFile _Result = null;
                 Exception _Exception = null;
@@ -224,7 +224,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void ExportNotionalTransferAsync(string tcXmlfile, System.DateTime tdExecutiondate, int tnDirectexport, int tnTransnet, int tnSettlementPocket, string tcDepository, string tcOperation, string tcExchangecode, int tnSettlement, string tcGroupCode, string tcDpCode, string tcFiletoimport, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 string _Result = null;
                 Model.clsZipFile vFileDetail = null;
@@ -250,7 +250,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void getPOAtoNBFCExportAsync(string tcCertificatesubject, string tcDpcode, int tnDirectexport, string tcFilepath, string tcBentopoolXmlfile, System.DateTime tdExecutiondate, int tnEdpmversion, int tnSpeedeexport, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, string tcDepository, string tcTransfercriteria, string tcInstructiontype, int tnFreezerecords, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 clsZipFile _Result = null;
                 Exception _Exception = null;
@@ -275,7 +275,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void ExportDeliveryPositionAsync(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, string tcFiletoimport, System.DateTime tdTransDate, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 List<Model.clsZipFile> _Result = null;
                 Exception _Exception = null;
@@ -300,7 +300,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void GetDpNameAsync(object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 clsZipFile _Result = null;
                 Exception _Exception = null;
@@ -326,7 +326,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void RoleCheckforDelPosAsync(string AddRole, string EditRole, string DeleteRole, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 string _Result = null;
                 Exception _Exception = null;
@@ -353,7 +353,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void GetPledgeDetailsAsync(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 Model.clsZipFile _Result = null;
                 Exception _Exception = null;
@@ -378,7 +378,7 @@ namespace FenraTo.QueryDataProxy
         }
         public void ExportEarlyPayinAsync(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnActualpayin, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, string tcFiletoimport, System.DateTime tdPreviousexecutiondate, bool tlPrincipaltoearlypayin, string tcTransfercriteria, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, int tnEasiformat, int tnDailyscripmaster, System.DateTime tdTransactiondate, object userState = null)
         {
-            new System.Threading.Thread(((Action)(() =>
+            new System.Threading.Thread(((System.Threading.ThreadStart)(() =>
             {
                 List<clsZipFile> _Result = null;
                 Exception _Exception = null;

@@ -68,9 +68,9 @@ namespace FenraTo.ReportProgressDuplexProxy {
         }
 
         private void OngetCashSegmentDetailsPDFCompleted(object state) {
-            if ((this.aghp != null)) {
+            if ((this.getCashSegmentDetailsPDFCompletedHandler != null)) {
                 System.ServiceModel.ClientBase<IReportProgressService>.InvokeAsyncCompletedEventArgs e = ((System.ServiceModel.ClientBase<IReportProgressService>.InvokeAsyncCompletedEventArgs)(state));
-                this.aghp(this, new System.ComponentModel.AsyncCompletedEventArgs(e.Error, e.Cancelled, e.UserState));
+                this.getCashSegmentDetailsPDFCompletedHandler(this, new System.ComponentModel.AsyncCompletedEventArgs(e.Error, e.Cancelled, e.UserState));
             }
         }
 
@@ -150,9 +150,9 @@ namespace FenraTo.ReportProgressDuplexProxy {
         }
 
         private void OngetClientTransDtlsPDFCompleted(object state) {
-            if ((this.aghq != null)) {
+            if ((this.getClientTransDtlsPDFCompletedHandler != null)) {
                 System.ServiceModel.ClientBase<IReportProgressService>.InvokeAsyncCompletedEventArgs e = ((System.ServiceModel.ClientBase<IReportProgressService>.InvokeAsyncCompletedEventArgs)(state));
-                this.aghq(this, new System.ComponentModel.AsyncCompletedEventArgs(e.Error, e.Cancelled, e.UserState));
+                this.getClientTransDtlsPDFCompletedHandler(this, new System.ComponentModel.AsyncCompletedEventArgs(e.Error, e.Cancelled, e.UserState));
             }
         }
 
@@ -201,9 +201,9 @@ namespace FenraTo.ReportProgressDuplexProxy {
         }
 
         private void OngetNotionalProfitLossPDFCompleted(object state) {
-            if ((this.aghr != null)) {
+            if ((this.getNotionalProfitLossPDFCompletedHandler != null)) {
                 System.ServiceModel.ClientBase<IReportProgressService>.InvokeAsyncCompletedEventArgs e = ((System.ServiceModel.ClientBase<IReportProgressService>.InvokeAsyncCompletedEventArgs)(state));
-                this.aghr(this, new System.ComponentModel.AsyncCompletedEventArgs(e.Error, e.Cancelled, e.UserState));
+                this.getNotionalProfitLossPDFCompletedHandler(this, new System.ComponentModel.AsyncCompletedEventArgs(e.Error, e.Cancelled, e.UserState));
             }
         }
 
@@ -275,9 +275,9 @@ namespace FenraTo.ReportProgressDuplexProxy {
         }
 
         private void OngetCashSegmentCostBasisPDFCompleted(object state) {
-            if ((this.aghs != null)) {
+            if ((this.getCashSegmentCostBasisPDFCompletedHandler != null)) {
                 System.ServiceModel.ClientBase<IReportProgressService>.InvokeAsyncCompletedEventArgs e = ((System.ServiceModel.ClientBase<IReportProgressService>.InvokeAsyncCompletedEventArgs)(state));
-                this.aghs(this, new System.ComponentModel.AsyncCompletedEventArgs(e.Error, e.Cancelled, e.UserState));
+                this.getCashSegmentCostBasisPDFCompletedHandler(this, new System.ComponentModel.AsyncCompletedEventArgs(e.Error, e.Cancelled, e.UserState));
             }
         }
 
