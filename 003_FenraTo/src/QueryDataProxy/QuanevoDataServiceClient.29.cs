@@ -6,13 +6,6 @@ namespace FenraTo.QueryDataProxy {
     
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
         
-        public System.Threading.Tasks.Task<Model.clsZipFile> NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) {
-            if (this.TwoTier) {
-                return new BLL.bllDashBoard(this.CurrentUserObj).NbfcctrlAsync(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
-            }
-            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
-            return QuanevoDataClient.NbfcctrlAsync(tnClearbalance, tnClearstocks, tcFirmFilter, tdPoadate, tdFinancedate, tdMarketdate, tnTransfermodeclearance, tcClientcode);
-        }
 
         public void NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate { 
@@ -40,13 +33,6 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public System.Threading.Tasks.Task<Model.clsZipFile> IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) {
-            if (this.TwoTier) {
-                return new BLL.bllDashBoard(this.CurrentUserObj).IVRLogDetailsAsync(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
-            }
-            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
-            return QuanevoDataClient.IVRLogDetailsAsync(tdStartDate, tdEndDate, LDClientCode, CDSLCode, NSDLCode);
-        }
         
         public void IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate { 
@@ -74,13 +60,6 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public System.Threading.Tasks.Task<System.Collections.Generic.List<string>> GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole) {
-            if (this.TwoTier) {
-                return new BLL.bllLDClassLibrary(this.CurrentUserObj).GetRolesDetailsAsync(AddRole, EditRole, DeleteRole);
-            }
-            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
-            return QuanevoDataClient.GetRolesDetailsAsync(AddRole, EditRole, DeleteRole);
-        }
         
         public void GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate { 
@@ -108,13 +87,6 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public System.Threading.Tasks.Task<Model.clsZipFile> getProbableBreakAsync(Model.ShortageDeliveryEntity param) {
-            if (this.TwoTier) {
-                return new BLL.bllShortageDelivery(this.CurrentUserObj).getProbableBreakAsync(param);
-            }
-            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
-            return QuanevoDataClient.getProbableBreakAsync(param);
-        }
         
         public void getProbableBreakAsync(Model.ShortageDeliveryEntity param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate { 
@@ -142,13 +114,6 @@ namespace FenraTo.QueryDataProxy {
             });
         }
         
-        public System.Threading.Tasks.Task<Model.clsZipFile> getExchProbableBreakAsync(Model.ShortageDeliveryEntity param) {
-            if (this.TwoTier) {
-                return new BLL.bllShortageDelivery(this.CurrentUserObj).getExchProbableBreakAsync(param);
-            }
-            QuanevoDataService QuanevoDataClient = ServiceFactory.CreateQuanevoDataClient();
-            return QuanevoDataClient.getExchProbableBreakAsync(param);
-        }
         
         public void getExchProbableBreakAsync(Model.ShortageDeliveryEntity param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate { 

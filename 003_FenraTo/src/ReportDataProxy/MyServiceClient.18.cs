@@ -23,7 +23,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.GetShortageReportNameAsync(objShortageDeliveryEntity).Result };
+                    results = new object[] { base.Channel.GetShortageReportName(objShortageDeliveryEntity) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -40,7 +40,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    base.Channel.RefreshBenChgParamAsync(vBenCharParam, cOptionName, LDDalvezoBranch).Wait();
+                    base.Channel.RefreshBenChgParam(vBenCharParam, cOptionName, LDDalvezoBranch);
                     results = new object[0];
                 }
                 catch (System.Exception ex) {
@@ -58,7 +58,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.BenChgCSVAsync(CsvFileName, OptionName).Result };
+                    results = new object[] { base.Channel.BenChgCSV(CsvFileName, OptionName) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -75,7 +75,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.GetBenificiaryClientPDFAsync(tdStartdate, tdEnddate, telnoFen, filename, clientWise, Address1, address2, cBothSide, bBenToPool, bOffMkt, bIntSettle, tdEntryDate, ListCode, RangeType).Result };
+                    results = new object[] { base.Channel.GetBenificiaryClientPDF(tdStartdate, tdEnddate, telnoFen, filename, clientWise, Address1, address2, cBothSide, bBenToPool, bOffMkt, bIntSettle, tdEntryDate, ListCode, RangeType) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -92,7 +92,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.GetSpaninterestcalculationPDFAsync(firm, tdStartdate, tdEnddate, tnCreditInterest, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tnChargeabove, telnoFen, filename, clientWise, Address1, address2).Result };
+                    results = new object[] { base.Channel.GetSpaninterestcalculationPDF(firm, tdStartdate, tdEnddate, tnCreditInterest, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tnChargeabove, telnoFen, filename, clientWise, Address1, address2) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -109,7 +109,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.GetPayoutInstructionAsync(tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby).Result };
+                    results = new object[] { base.Channel.GetPayoutInstruction(tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -126,7 +126,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.getPayoutInstructionDosFileAsync(_listFileName, Depositor, DPID, ExecutionDate, cOutputFileName, tnNoOfCopies, tcAction, vuserState, ExtraBlankLine, DpName).Result };
+                    results = new object[] { base.Channel.getPayoutInstructionDosFile(_listFileName, Depositor, DPID, ExecutionDate, cOutputFileName, tnNoOfCopies, tcAction, vuserState, ExtraBlankLine, DpName) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -143,7 +143,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.GetActualDematDataAsync(tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby).Result };
+                    results = new object[] { base.Channel.GetActualDematData(tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -160,7 +160,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.getActualDematDataDosFileAsync(_listFileName, Depositor, DPID, CMCLIENTID, MarketType, ExecutionDate, ForLast, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, ExtraBlankLine).Result };
+                    results = new object[] { base.Channel.getActualDematDataDosFile(_listFileName, Depositor, DPID, CMCLIENTID, MarketType, ExecutionDate, ForLast, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction, ExtraBlankLine) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -177,7 +177,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.GetInterSettlementTransferAsync(tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby).Result };
+                    results = new object[] { base.Channel.GetInterSettlementTransfer(tnLastserialno, tcSlipbookxmlfile, tcDpid, tcDepository, tnOptionselected, tcExchangecode, tdExecutiondate, tnEntireserialno, tnStartserial, tnEndserial, tcParentbroker, tcOperation, tnReinitialize, tnClubisin, tcOrderby) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -194,7 +194,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.getInterSettlementDosFileAsync(Depositor, DPID, FileName, ExecutionDate, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction).Result };
+                    results = new object[] { base.Channel.getInterSettlementDosFile(Depositor, DPID, FileName, ExecutionDate, cOutputFileName, tnNoOfCopies, tcCompnayName, tcAction) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -211,7 +211,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.getAMLDosFileAsync(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction).Result };
+                    results = new object[] { base.Channel.getAMLDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -228,7 +228,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.getChequeDosFileAsync(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction).Result };
+                    results = new object[] { base.Channel.getChequeDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
@@ -245,7 +245,7 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    results = new object[] { base.Channel.getCTCLDosFileAsync(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction).Result };
+                    results = new object[] { base.Channel.getCTCLDosFile(tcOutputFileName, tnNoOfCopies, tcCompnayName, tcAction) };
                 }
                 catch (System.Exception ex) {
                     error = ex;
