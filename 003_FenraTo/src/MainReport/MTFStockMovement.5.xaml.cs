@@ -5,18 +5,13 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraRichEdit.API.Native;
-using LD.Model;
-using LDAddon.bll;
+using Model;
 using FenraTo.AddonProxy;
 using FenraTo.DayToDayProxy;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
-using FenraTo.ParameterChanges;
 using FenraTo.QueryDataProxy;
-using FenraTo.RMSReports;
-using FenraTo.ServicesStatus;
 using Microsoft.Win32;
-using Microsoft.Windows.Controls;
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
@@ -506,9 +501,9 @@ namespace FenraTo.MainReport
             return lcFormatted;
         }
 
-        private void loaddonpro_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
+        private void loaddonpro_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            loaddonpro.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(loaddonpro_GetRolesDetailsCompleted);
+            loaddonpro.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(loaddonpro_GetRolesDetailsCompleted);
             if (e.Error != null)
                 MessageHelper.Show(e.Error);
             else if (e.Result != null && e.Result.Count > 0)
