@@ -12,9 +12,9 @@ namespace BLL
     public class BLLActiveInactiveClient
     {
         public BLLActiveInactiveClient(Model.modUser CurrentUserObj) { }
-        public string CreateZip(System.Collections.Generic.List<string> arr) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CreateZip(System.Collections.Generic.List<string> arr) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getActInactClient() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getExchange() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getExchange() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLActualsettlementReport
@@ -74,9 +74,9 @@ namespace BLL
         public Model.clsZipFile DosITTurnover(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tnCopies, string tcFilename, string tcOptionType, string tcReportOutput, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChangePymtReqStatus(System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getCtclMaster(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getITTurnoverReport(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getITTurnoverReport(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMasterDetails(string lcProductFirmFilter, string lcBranchFirmFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveChangePymtReqStatus(string p_Str, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveChangePymtReqStatus(string p_Str, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLCliNonUsingSw
@@ -102,10 +102,10 @@ namespace BLL
     public class BLLClientFundRep
     {
         public BLLClientFundRep(Model.modUser CurrentUserObj) { }
-        public string CreateDAT(System.Collections.Generic.List<string> lstFileName, System.Collections.Generic.List<string> lstFileData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CreateDAT(System.Collections.Generic.List<string> lstFileName, System.Collections.Generic.List<string> lstFileData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string CreateZip(System.Collections.Generic.List<string> arr) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientFund(string tcExch, System.DateTime dtStartDate, System.DateTime dtEndDate, int tnFileGen, string tcFileName, int tnIgnoreFO, int tnLedgerBal, out string cMemberCode, out string datPath) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getExchange() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getExchange() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLClientLedger
@@ -151,7 +151,7 @@ namespace BLL
     public class BLLCollateralDet
     {
         public BLLCollateralDet(Model.modUser CurrentUserObj) { }
-        public string CollateralDet() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CollateralDet() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLCourierRegister
@@ -174,7 +174,7 @@ namespace BLL
     {
         public BLLDalvezoInterface(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DalvezoInterface(string tcFirmNumber, System.DateTime tdStartDate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string ExportDalvezoInterface(string tcFirmNumber, System.DateTime tdStartDate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExportDalvezoInterface(string tcFirmNumber, System.DateTime tdStartDate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLDebitCreditNote
@@ -195,7 +195,7 @@ namespace BLL
     {
         public BLLDematBal(Model.modUser CurrentUserObj) { }
         public string getDematBal(string Exch, string grCode, System.DateTime startDate, int UseIntCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getMarginDetails(string FileName, string tcBooktype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getMarginDetails(string FileName, string tcBooktype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLDormantAcc
@@ -238,7 +238,7 @@ namespace BLL
     {
         public BLLFranchiseeMISRpt(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile Fambreakupbrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Fambrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string Fambrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Familycrossmonth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMasterDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Robrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -328,7 +328,7 @@ namespace BLL
     public class BLLOutSourceStatic
     {
         public BLLOutSourceStatic(Model.modUser CurrentUserObj) { }
-        public string GetDate(string FOPayindate, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDate(string FOPayindate, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirm() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOutsourcefilewithnewformat(string tcfirmnumber, System.DateTime tdFromdate, System.DateTime tdTodate, int tncommodity, string tcImportClientList, int tnBounceContract, string FileFormat) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOutSourceStatic(string tcfirmnumber, System.DateTime tdFromdate, System.DateTime tdTodate, int tncommodity, string tcImportClientList) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -339,7 +339,7 @@ namespace BLL
         public BLLPLPeriodicalBalance(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getBalanceSheet(int tnAngleselection, int tnDatasessionid, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, string PreFinancialYear, ref string tcXMLFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProfitloss(int tnAngleselection, int tnDatasessionid, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, string PreFinancialYear, ref string tcXMLFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSchedule(int tnAngleselection, int tnDatasessionid, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, ref string tcXMLFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getSchedule(int tnAngleselection, int tnDatasessionid, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, ref string tcXMLFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLPOAInstructionInMatur
@@ -357,7 +357,7 @@ namespace BLL
         public Model.clsZipFile getCBCode(long tnBatchnumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeDetails(System.DateTime ldStartDate, System.DateTime ldEndDate, string lcMainString, string lcOownCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile PaymentBatchReInitilizaion(int tnBatch, ref string tcXmlfilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.clsZipFile> Print(System.Collections.Generic.List<Model.PaymentDetailsSC> lst, string tcLayout, bool tnIsPlainCheque, bool tnPrintBankDetails, bool tnPause, string tcBankCode, string p_OutputType, string ctxtFileName, int tnCopies, ref string lcResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<Model.clsZipFile> Print(System.Collections.Generic.List<Model.PaymentDetailsSC> lst, string tcLayout, bool tnIsPlainCheque, bool tnPrintBankDetails, bool tnPause, string tcBankCode, string p_OutputType, string ctxtFileName, int tnCopies, ref string lcResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetPaymentBatchReInitilizaion(string tcXmlfilename, int tnBatch) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -397,9 +397,9 @@ namespace BLL
     public class BLLSEBIMTFPos
     {
         public BLLSEBIMTFPos(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getProdDesc() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getProdDesc() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScriptCode(string tcOptionType, System.DateTime tdtransdate, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SEBIMTFPos(string Exch, string GrCode, string grName, int Settlement, System.DateTime SaudaDate, string FileName, int prodCode, string ScriptCode, string tcOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SEBIMTFPos(string Exch, string GrCode, string grName, int Settlement, System.DateTime SaudaDate, string FileName, int prodCode, string ScriptCode, string tcOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLScripMaster
@@ -502,21 +502,21 @@ namespace BLL
     public class BllAutoReconciliation
     {
         public BllAutoReconciliation(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile createReceiptImportFile(string fileName, string bankCode, string bankRecoType, System.DateTime shortDate, System.DateTime workingDate, int tnPurpose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBankCodeDetails(string bankRecoType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetBankRecoDetails(Model.AutoBankRecoParam autoBankParam, string bankRecoType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getJvDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<System.DateTime> getPayoutDateLimit(string exchangeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string InsertReconcileRecords(string fileName, string bankCode, string bankRecoType, int tnIgnorecheck, int naspuniqueid) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile JvSaveDetails(string FileName, string JvSeries, System.DateTime JvDate, string JvNumber, string JvExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string createReceiptImportFile(string fileName, string bankCode, string bankRecoType, System.DateTime shortDate, System.DateTime workingDate, int tnPurpose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBankCodeDetails(string bankRecoType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetBankRecoDetails(Model.AutoBankRecoParam autoBankParam, string bankRecoType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getJvDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getPayoutDateLimit(string exchangeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<DateTime> InsertReconcileRecords(string fileName, string bankCode, string bankRecoType, int tnIgnorecheck, int naspuniqueid) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile JvSaveDetails(string FileName, string JvSeries, System.DateTime JvDate, string JvNumber, string JvExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BllManualReconciliation
     {
         public BllManualReconciliation(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getBankDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBankDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientSec(string tcBankCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetMannualRecoDetails(Model.MannualBankRecoParam MannualBankParam, string tcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetMannualRecoDetails(Model.MannualBankRecoParam MannualBankParam, string tcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMonthYearDetails(int tnStartYear, int tnEndYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveMannualRecoDetails(string tcBankrecoxmlfile, string vBankCode, System.DateTime vClearenceDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -547,12 +547,12 @@ namespace BLL
     public class balLiquidation
     {
         public balLiquidation(Model.modUser CurrentUserObj) { }
-        public string DeleteFooterDetail(string lcLayoutCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile DeleteFooterDetail(string lcLayoutCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFooterDetail(string lcLayoutCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetLayoutName() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetLiqLayoutDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetLiqLetterExtraDetails(System.DateTime tdStartDate, string tcLetterName, string tcUserState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveFooterDetail(Model.Liquidation LiquidationSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetLayoutName() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetLiqLayoutDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetLiqLetterExtraDetails(System.DateTime tdStartDate, string tcLetterName, string tcUserState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveFooterDetail(Model.Liquidation LiquidationSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateFooterDetail(Model.Liquidation LiquidationSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -578,7 +578,7 @@ namespace BLL
     {
         public bllAccountOpeningLetter(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientListTable(System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getDocument() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDocument() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAccuredBrok
@@ -716,10 +716,10 @@ namespace BLL
     public class bllAutoBrTransTransfer
     {
         public bllAutoBrTransTransfer(Model.modUser CurrentUserObj) { }
-        public string CheckActiveInactiveClients(string Clientcode, string Calledfrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CheckActiveInactiveClients(string Clientcode, string Calledfrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile fngetclientnetrate(string lcFileName, string ReplaceCode, int ReplaceProdcutCode, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBrTrnClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string tcOption, System.DateTime tdTransactiondate, string lcFilter, int tnRecalculatebrokerage, Model.ModAutoBrTransTransfer loRow) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getOFSTrntrfdet(System.Collections.Generic.List<Model.getSettlementMaster> mList, System.DateTime tdTransactiondate, string tcClientcode, string tcScripcode, string tcBuysell, string tcAllocationmethod) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getBrTrnClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string tcOption, System.DateTime tdTransactiondate, string lcFilter, int tnRecalculatebrokerage, Model.ModAutoBrTransTransfer loRow) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getOFSTrntrfdet(System.Collections.Generic.List<Model.getSettlementMaster> mList, System.DateTime tdTransactiondate, string tcClientcode, string tcScripcode, string tcBuysell, string tcAllocationmethod) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getTransactionDataforBrTransfer(string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcTerminalfilter, int tnInstitutionalmarker, string tcProductfilter, string tcTransactiontype, string tcTerminalcodefilter, string tchecklockstatus, string tcTradenumber, string tcTradesource, string tcCpCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile setClienttradesforbrtrf(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateClDailytranedit(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcXmlfile, string tcTrantype, string tcClearexchcode, string tcClearbooktypecode, int tnClearsettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -729,12 +729,12 @@ namespace BLL
     public class bllAutoCshBnk
     {
         public bllAutoCshBnk(Model.modUser CurrentUserObj) { }
-        public string fnClientValidate(string p_str, string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile fnClientValidate(string p_str, string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeDetails(string tcAcCode, string tcCheque, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientDetails(int tnRowHandle, string tcClientCode, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getClientDetails(int tnRowHandle, string tcClientCode, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientFilter(int tnCorrelate, string tcSeriesBrCode, string tcSearchFilter, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdateAutoCashBank(string p_ComionStr, string p_LoginDet, string p_Str, ref string p_msg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile UpdateAutoCashBank(string p_ComionStr, string p_LoginDet, string p_Str, ref string p_msg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAutoDematModification
@@ -800,8 +800,8 @@ namespace BLL
     public class bllBankMaster
     {
         public bllBankMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getBankSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetNotesPrefix(int count, List<string> RoleButton, int? RecordNum, out bool AllRecords, out string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBankSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetNotesPrefix(int count, List<string> RoleButton, int? RecordNum, out bool AllRecords, out string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetBankMaster(string Oowncode, string Fibsacct, string Address1, string Address2, string Address3, string City, int Pincode, int AccountNoLength, string RTGSBankName, string PaymentMode, string UserAction, string CODINBANKCODE, string CLIENCODE, int NMAPPING, int NDUALMAPPING, int NATOMBANK, string CATOMBANKCODE) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -883,7 +883,7 @@ namespace BLL
         public Model.clsZipFile GetMasterDetails(string tcSoftwareType, string tcOperator) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSearchClientlist(string tcFirmnumber, string tcFiltercond, string tcBranchFilter, string tcSubstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile JvExportforBenDiv(string tcXmlfilename, string tcScripcode, string tcScripname, string tcJvnumber, int tnUseseries, string tcDebitaccode, string tcExchCode, string tcNarraion1, string tcNarraion2, string tcNarraion3, string tcNarraion4, string tcSeriscode, string tcSeriestag, System.DateTime tdUpdatedt, System.DateTime tdJvDate, int tnMarkDebitqty, double tnRatepershare, bool tbBeneficiarydiv, bool lbScripimport, string tcTdsaccount, double tnTdsrate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string saveipoalloc(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcScripcode, string tcXmlFile, System.DateTime tdTransactiondt, double tnMarketrate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.String saveipoalloc(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcScripcode, string tcXmlFile, System.DateTime tdTransactiondt, double tnMarketrate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBeneficiaryHolding
@@ -915,7 +915,7 @@ namespace BLL
     public class bllBeneficiaryPOAStock
     {
         public bllBeneficiaryPOAStock(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getAllCompanies() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getAllCompanies() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBeneficiaryGrid(string tcExchangecode, string tcBendpcode, string tcBendpid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdMarketdate, string tcStartcode, string tcEndcode, string tcBackend, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireexchange, int tnEntiredp, int tnEntiredate, int tnEntireclients, int tnLasclients, int tnLastvaluation, int tnIlliquidpickup, System.DateTime tdIlliquiddate, string tcPerPoastring, string ExcelFileName, int tnEntirescrips, string tcStartscripcode, string tcEndscripcode, int tnEntireproduct, string tcProductcode, int tnSebimtfclients) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBeneficiaryPOADosFile(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, string tcExchangecode, string tcBendpcode, string tcBendpid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdMarketdate, string tcStartcode, string tcEndcode, string tcBackend, int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireexchange, int tnEntiredp, int tnEntiredate, int tnEntireclients, int tnLasclients, int tnLastvaluation, int tnIlliquidpickup, System.DateTime tdIlliquiddate, string tcPerPoastring, Model.BeneficiaryPOAStockEntity o, int tnEntirescrips, string tcStartscripcode, string tcEndscripcode, int tnEntireproduct, string tcProductcode, int tnSebimtfclients) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBenMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -942,7 +942,7 @@ namespace BLL
         public Model.clsZipFile GetBenToPoolExport(string ListFileName, string BentopoolFile, string serial, string tcCertificatesubject, string tcDpcode, int tnDirectexport, int tndatasessionid, System.DateTime tdExecutiondate, string tcOperation, string tcTransfercriteria, int tnEdpmversion, int tnSpeedeexport, int tnPrefixformat, string tcTransferreasoncode, string tctransfer, int tnPhysicaltransfer, int tnOfferforbuy, int tnCusaaccount, ref string WarningMsg, string tcNseXmlfile, int tnEasiformat, int tnUccFormat, int tnBlockwithearlypayin) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDepositorName() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNormalClients(string ClientCategory) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdateSlipBookNumberUsed(int Used, string CBooktypeCode, int BookNumber, string slipBook, string ExchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile UpdateSlipBookNumberUsed(int Used, string CBooktypeCode, int BookNumber, string slipBook, string ExchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBillDataGeneration
@@ -983,16 +983,16 @@ namespace BLL
         public Model.clsZipFile getBonusallcdet(System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcExchange, string tcBooktypecode, int tnSettlement, string tcscripcode, int tnStartratio, int tnEndration, System.DateTime tdUptodt, int tnAvoidfraction, string strOption, bool tlAllocatebyqty, bool tlPoastock, int tnPoolaccount, System.DateTime tdStartdate, System.DateTime tdEnddate, System.Collections.Generic.List<Model.ScripDataSC> mScriplist, bool tbOnlyPOA, int tnAngleselection, bool tlOnlyPool) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getLiquidbees(string tcXmlfilename, string tcExchange, string tcBooktypecode, int tnSettlement, string tcScripcode, System.DateTime tdUptodt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMasterdetforBonus() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getScripDemerger(System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcScripcode, string tcExchange, string tcBooktypecode, int tnSettlement, System.DateTime tdUptodt, bool tlMaincompanyclosure, bool tlPoastock, bool tlOnlyPOA) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getScripDemergerSave(System.DateTime tdUpdate, string tcExchcode, string tcBooktypecode, string tcTranBooktypecode, int tnSettlement, string tcScripcode, string tcXmlfile, int tnMaincompanyclose, string tcPOABooktypecode, bool tlPoastock, System.DateTime tdEntrydate, bool tlOnlyPoastock, int tnOpensettlement, System.DateTime tdPOADate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getScripDemerger(System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcScripcode, string tcExchange, string tcBooktypecode, int tnSettlement, System.DateTime tdUptodt, bool tlMaincompanyclosure, bool tlPoastock, bool tlOnlyPOA) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getScripDemergerSave(System.DateTime tdUpdate, string tcExchcode, string tcBooktypecode, string tcTranBooktypecode, int tnSettlement, string tcScripcode, string tcXmlfile, int tnMaincompanyclose, string tcPOABooktypecode, bool tlPoastock, System.DateTime tdEntrydate, bool tlOnlyPoastock, int tnOpensettlement, System.DateTime tdPOADate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Object saveLiquidbees(string tcXmlfile, string tcExchcode, string tcBooktypecode, int tnSettlement, System.DateTime tdUpdate, string tcScripcode, string tcTranBooktypecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBranchCTCLlimit
     {
         public bllBranchCTCLlimit(Model.modUser CurrentUserObj) { }
-        public string ExProcBranchCTCLimit(BranchCTCLimitParam vGetProcBranchCTCLimit, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getBranchCTCLimit(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExProcBranchCTCLimit(BranchCTCLimitParam vGetProcBranchCTCLimit, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBranchCTCLimit(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBranchMaster
@@ -1015,13 +1015,13 @@ namespace BLL
     public class bllBrokTally
     {
         public bllBrokTally(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getAutobooktypetransfer(int tnAngleSelection, string tcMainDematsettlementfilter, string tcCashsettlementfilter, string tcNodelsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, string tcExCashSettlementfilter, out string tcFileName1, out string tcFileName2, System.DateTime tdTransactionDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBranchDetails(int tnOptionType, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBrokTally(System.DateTime tdTransactiondate, string tcBillfilter, string tcLedgerfilter, string tcBranchfilter, int tnAngleselection, string tcCashfilter, string tcFofilter, int tnIncludecustodian) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBrokTallyDosFile(Model.BrokTallyCriteria objBrokTallyCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getAutobooktypetransfer(int tnAngleSelection, string tcMainDematsettlementfilter, string tcCashsettlementfilter, string tcNodelsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, string tcExCashSettlementfilter, out string tcFileName1, out string tcFileName2, System.DateTime tdTransactionDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBranchDetails(int tnOptionType, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBrokTally(System.DateTime tdTransactiondate, string tcBillfilter, string tcLedgerfilter, string tcBranchfilter, int tnAngleselection, string tcCashfilter, string tcFofilter, int tnIncludecustodian) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBrokTallyDosFile(Model.BrokTallyCriteria objBrokTallyCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetBrokTallyReportNameBll(Model.BrokTallyCriteria objBrokTallyCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getExchObligationData(System.Collections.Generic.List<string> loExchange, System.Collections.Generic.List<string> loSegmentPermitted, System.Collections.Generic.List<string> loExchangeOperation, System.DateTime tdStartDate, System.DateTime tdEndDate, int tnIncludeCustodian, System.Collections.Generic.List<string> WapOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getExchObligationDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getExchObligationData(System.Collections.Generic.List<string> loExchange, System.Collections.Generic.List<string> loSegmentPermitted, System.Collections.Generic.List<string> loExchangeOperation, System.DateTime tdStartDate, System.DateTime tdEndDate, int tnIncludeCustodian, System.Collections.Generic.List<string> WapOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getExchObligationDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveAutobooktypetransfer(string tcDelFilename, string tcToBeDelFilename, System.DateTime tdExecutionDate, System.DateTime tdDoExecutionDate, System.DateTime tdTransactionDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1041,9 +1041,9 @@ namespace BLL
     {
         public bllBrokerageSharing(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetBrokerageSharingBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetBrokerageSharingUpdate(Model.BrokerageSharingMasterParam vBrokerageSharingMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetBrokerageSharingView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDosBrokerageSharing(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetBrokerageSharingUpdate(Model.BrokerageSharingMasterParam vBrokerageSharingMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetBrokerageSharingView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosBrokerageSharing(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getNRIFileExpClient(bool llUCCCategory, string tcFilterString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1065,11 +1065,11 @@ namespace BLL
         public Model.clsZipFile GetPldgeUnPledgeDetails(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPledgeCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPledgeDtlsDosfile(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, string tcFileName, int tnCopies, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getUnMarkPledgeStock(string tcPledgeCode, string tcScripCode, string tcincludemarginacc, string tcclearbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getUnMarkPledgeStock(string tcPledgeCode, string tcScripCode, string tcincludemarginacc, string tcclearbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveData(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, double tnBrFund, double tnStockValue, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveModifyPledgeeCode(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveUnMarkPledgeStock(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile submodifyPledge(List<modUnMkPledgeStk> lstsubmodifypledge) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveModifyPledgeeCode(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveUnMarkPledgeStock(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string submodifyPledge(List<modUnMkPledgeStk> lstsubmodifypledge) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBuyInReversal
@@ -1134,11 +1134,11 @@ namespace BLL
     public class bllCashBankPayDetails
     {
         public bllCashBankPayDetails(Model.modUser CurrentUserObj) { }
-        public string CashBankProcedure(Model.CashBankParam vCashBankParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string fnVoucherClientValidate(string p_str, ref string p_msg, ref string lcCode, ref string AccBankDet, ref string GSTDet, bool VouIncFirst, string Mode, int ApplyGST, string ServiceSate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CashBankProcedure(Model.CashBankParam vCashBankParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile fnVoucherClientValidate(string p_str, ref string p_msg, ref string lcCode, ref string AccBankDet, ref string GSTDet, bool VouIncFirst, string Mode, int ApplyGST, string ServiceSate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCashBankEdit(string vVoucherNO, string Mode, string tcFinyear, ref string vCBDetail, ref string ContraDetail, ref string CheckerMaker, string p6) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCashBankPayDetails(string vOpt, string Mode, ref string vCBDetail, ref bool AllowSplJv, ref string BankBalance, ref string DefBranch) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getJournalEdit(string vVoucherNO, string Mode, string InvoiceNo, string tcFinyear, ref string vJVDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getJournalEdit(string vVoucherNO, string Mode, string InvoiceNo, string tcFinyear, ref string vJVDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getLastChqNoWithDRCR(string AccountCode, string SeriesCode, ref int LastChqNo, ref string BankBalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string JournalProcedure(Model.JournalParam vJournalParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Personalbalance(string vClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1166,8 +1166,8 @@ namespace BLL
     {
         public bllCashCompanyMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetCashCompanyMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetCashCompanyMasterUpdate(Model.CashCompanyMasterParam vCashCompanyMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCashCompanyMasterView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref int SearchRecNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCashCompanyMasterUpdate(Model.CashCompanyMasterParam vCashCompanyMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCashCompanyMasterView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref int SearchRecNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosCashCompanyMaster(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchCashCompanyMaster(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1217,8 +1217,8 @@ namespace BLL
     public class bllChExecDate
     {
         public bllChExecDate(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetChangeExecdateDet(string tcDepository, string tcExchangecode, int tnEntireserialno, long tnStartserialno, long tnEndserialno, System.DateTime tdOldExecutiondate, int tnOnlybentoclient, int tnPledgeinstruction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public bool SaveChangeExecDate(System.DateTime tdNewExecutiondate, string FileName, int tnPledgeinstruction, string tcOptionType, string tcCurrentstatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetChangeExecdateDet(string tcDepository, string tcExchangecode, int tnEntireserialno, long tnStartserialno, long tnEndserialno, System.DateTime tdOldExecutiondate, int tnOnlybentoclient, int tnPledgeinstruction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveChangeExecDate(System.DateTime tdNewExecutiondate, string FileName, int tnPledgeinstruction, string tcOptionType, string tcCurrentstatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCheckSettingOption
@@ -1292,8 +1292,8 @@ namespace BLL
     {
         public bllClientBankAccounts(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getBankNames() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getClientBankDetails(string strClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getClients(int RecordNumber, string strClientCode, ref int TotalCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientBankDetails(string strClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClients(int RecordNumber, string strClientCode, ref int TotalCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateBankDetails(Model.ClientBankDetails o, string strGridRows) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1325,7 +1325,7 @@ namespace BLL
         public Model.clsZipFile ClientControlDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ClientControlExchPref() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.EmailParameter GetClientEmailDetails(string cClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDosClientControl(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorefirmnumber, int tnIgnoresubbroker, System.DateTime tdSpandate, int tnApplycredit, int tnIncludebenbalance, System.DateTime tdPoadate, string tcFirmfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirstExch, string tcSecondExch, string tcThirdExch, string tcFourthExch, string tnOrderBy, int tnAscending, string tcFilterBy, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcFamilyfilter, string tcSubgroupfilter, string tcTeamleaderfilter, string tcIntroducerfilter, string tcRelmanagerfilter, string tcDealerfilter, System.DateTime tdMarketdate, int tnUptodate, string PreFinancialYear, ref string p_OutputType, int tnApprovedscrips) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosClientControl(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorefirmnumber, int tnIgnoresubbroker, System.DateTime tdSpandate, int tnApplycredit, int tnIncludebenbalance, System.DateTime tdPoadate, string tcFirmfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirstExch, string tcSecondExch, string tcThirdExch, string tcFourthExch, string tnOrderBy, int tnAscending, string tcFilterBy, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcFamilyfilter, string tcSubgroupfilter, string tcTeamleaderfilter, string tcIntroducerfilter, string tcRelmanagerfilter, string tcDealerfilter, System.DateTime tdMarketdate, int tnUptodate, string PreFinancialYear, ref string p_OutputType, int tnApprovedscrips) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientGlobalOption
@@ -1390,8 +1390,8 @@ namespace BLL
         public Model.clsZipFile getSearchClientDtls(string lcfilter, string SingleClData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSegmentProductDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSmsUserDefineDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getUserdefinedModirec(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdateCluserdefined(string tcClientcode, Model.UserdefinedDetailsSC mUserDefine) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getUserdefinedModirec(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile UpdateCluserdefined(string tcClientcode, Model.UserdefinedDetailsSC mUserDefine) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientMasterBrokerage
@@ -1433,7 +1433,7 @@ namespace BLL
     public class bllClientRiskTemplate
     {
         public bllClientRiskTemplate(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getClientriskData(bool RecAddClient, int tnIgnoreswprovider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getClientriskData(bool RecAddClient, int tnIgnoreswprovider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskDetails(System.Nullable<int> RecordNum, bool AllRecords, ref int count, bool RecAddClient) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskDetailsBrowse() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskTemplate(System.Nullable<int> RecordNum, bool AllRecords, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1461,21 +1461,21 @@ namespace BLL
     {
         public bllClientScripBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientScripBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetClientScripBrokerageUpdate(Model.ClientScripBrokerageParam vClientScripBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientScripBrokerageUpdate(Model.ClientScripBrokerageParam vClientScripBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientScripCompany(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientScripnName(string tcSearchType, string tcSearchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientScripView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string lcScripCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDosClientScripBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SearchClientScripBrokerage(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosClientScripBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SearchClientScripBrokerage(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientSpanMargin
     {
         public bllClientSpanMargin(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getClientSpanClientList(int _Angleselection, string _MainString, string _ClientCode, string _ScripCode, string tcExchange, bool _CheckLedgerBalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientSpanMargin(System.DateTime Transactiondate, int Angleselection, string Clientfilter, string Scripfilter, string Mainstring, System.DateTime Previousdate, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, bool tlBrowseData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSettleDtls(string tcExchange, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSpanMarginDosFile(string ClientCode, Model.ClientSpanMarginCriteria objClientSpanMarginCriteria, bool tlBrowseData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientSpanClientList(int _Angleselection, string _MainString, string _ClientCode, string _ScripCode, string tcExchange, bool _CheckLedgerBalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientSpanMargin(System.DateTime Transactiondate, int Angleselection, string Clientfilter, string Scripfilter, string Mainstring, System.DateTime Previousdate, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, bool tlBrowseData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSettleDtls(string tcExchange, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSpanMarginDosFile(string ClientCode, Model.ClientSpanMarginCriteria objClientSpanMarginCriteria, bool tlBrowseData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientUpdationMaster
@@ -1519,12 +1519,12 @@ namespace BLL
         public string CheckActiveBranch(string lcBranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile FillBranchLookup() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCodeChangeConstraints() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetCodeChangeUpdate(Model.ModClientCodeChange vCodeChangeParam, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCodeChangeUpdate(Model.ModClientCodeChange vCodeChangeParam, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDetailsfromImport(string OptionName, List<Model.ModClientCodeChange> lstClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDetailsfromtblbrchreq(System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripCode(string tcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile InsertCodeChange(string FileName, string optionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<string> RoleCheck(out string[] RoleButtonArrey, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string[] RoleCheck(out string[] RoleButtonArrey, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchAccount() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchAccountTable(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1534,8 +1534,8 @@ namespace BLL
         public bllCommoditySpecific(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetCommoditySpecificBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCommoditySpecificExtraDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetCommoditySpecificUpdate(Model.CommoditySpecificParam vCommoditySpecificParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCommoditySpecificView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCommoditySpecificUpdate(Model.CommoditySpecificParam vCommoditySpecificParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCommoditySpecificView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCommodityTurnOver
@@ -1543,7 +1543,7 @@ namespace BLL
         public bllCommodityTurnOver(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetCommodityTurnOverBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCommodityTurnOverExtraDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetCommodityTurnOverUpdate(Model.CommodityTurnOverParam vCommodityTurnOverParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCommodityTurnOverUpdate(Model.CommodityTurnOverParam vCommodityTurnOverParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCommodityTurnOverView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1566,7 +1566,7 @@ namespace BLL
     {
         public bllConsolidatedScripBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetConsolidatedScripBrkBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetConsolidatedScripBrokerageUpdate(Model.ConsolidatedScripBrkParam vConsolidatedScripBrkParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetConsolidatedScripBrokerageUpdate(Model.ConsolidatedScripBrkParam vConsolidatedScripBrkParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetConsolidatedScripView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1617,7 +1617,7 @@ namespace BLL
     {
         public bllCorporateCtctlDealer(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetBranchDealerCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetCorporateCTCLDealer(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCorporateCTCLDealer(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetCorporateCTCLDealer(string CTCLGroupCode, string CTCLDealerCode, string CTCLCurrDealerCode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1644,7 +1644,7 @@ namespace BLL
     public class bllCtclTerminalMaster
     {
         public bllCtclTerminalMaster(Model.modUser CurrentUserObj) { }
-        public string CtclTermMappingUpdate(string tcOptionType, string tcExchange, string tcTerminal, string tcTerminalID, string tcDealercode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CtclTermMappingUpdate(string tcOptionType, string tcExchange, string tcTerminal, string tcTerminalID, string tcDealercode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetbllCtclTerminalLoad(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientListSearch(int angle, string str2) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientName(GetCtclTerminalMaster client) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1663,9 +1663,9 @@ namespace BLL
     public class bllCustodian
     {
         public bllCustodian(Model.modUser CurrentUserObj) { }
-        public string ExProcCustdionMast(Model.CustodianParam vGetProcCustodianParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExProcCustdionMast(Model.CustodianParam vGetProcCustodianParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientList(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getCustodian(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getCustodian(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCustodianDVPTradeBreakup
@@ -1717,15 +1717,15 @@ namespace BLL
     public class bllDelSebiPayout
     {
         public bllDelSebiPayout(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile CompanyIssueDetails(System.Collections.Generic.List<Model.ScripIssueSizeSC> lstCompIssueDet, string tcExchangeCode, string tcMainfilename, long lnFilesize) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string CompanyIssueDetails(System.Collections.Generic.List<Model.ScripIssueSizeSC> lstCompIssueDet, string tcExchangeCode, string tcMainfilename, long lnFilesize) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile companyIssueSizeforNSE(string tcfilename, string tcExchangeCode, string tcMainfilename, long lnFilesize) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile FOGetExchList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetClientAnnexure(string tcExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetFOContractMultiplier(string tcfilename, string tcExchangecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<string> GetClientAnnexure(string tcExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetFOContractMultiplier(string tcfilename, string tcExchangecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSebiMtfdata(string tcExchange, string tcfilename, string tcOperation, out string cMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertSebiPayout(Model.DelSebiPayout listSeb) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<string> RoleCheck(ref string tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdateCheckSQL(int CheckAccountGroup, int CheckAccount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile UpdateCheckSQL(int CheckAccountGroup, int CheckAccount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateFirmName(string tcoldfirmname, string tcnewfirmname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1742,28 +1742,28 @@ namespace BLL
     public class bllDeleteStockTransfer
     {
         public bllDeleteStockTransfer(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getDeleteStockTransfer(int nAngleselection, string cDematsettlementfilter, System.DateTime dStartdate, System.DateTime dEnddate, string cScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string setDeleteStockTransfer(string cTradexmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public bool getDeleteStockTransfer(int nAngleselection, string cDematsettlementfilter, System.DateTime dStartdate, System.DateTime dEnddate, string cScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setDeleteStockTransfer(string cTradexmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDeliveryBrokerage
     {
         public bllDeliveryBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDeliveryBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, string tcCalledFor, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDeliveryBrokerageUpdate(Model.DeliveryBrokerageParam vDeliveryBrokerageParam, string UserAction, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDeliveryBrokerageUpdate(Model.DeliveryBrokerageParam vDeliveryBrokerageParam, string UserAction, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDeliveryBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDosDeliveryBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosDeliveryBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDeliveryRequest
     {
         public bllDeliveryRequest(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getBranchList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getBranchList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClient(string ClientCode, string BranchCode, string OptionCalled, ref string ClientExistMessage, ref string TransDateCheck) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientList(string ClientName, string BranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDeliveryRequest(string ClientCode, System.DateTime transactiondate, string PanNumber, int tnEntirerefno, string tcReferencenumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDPCodes(string ClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string InsertUpdateDeliveryRequest(byte[] deliveryParameter, Model.DeliveryRequestEntity deliveryRequest) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.String InsertUpdateDeliveryRequest(byte[] deliveryParameter, Model.DeliveryRequestEntity deliveryRequest) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDematCharges
@@ -1788,18 +1788,18 @@ namespace BLL
         public string CheckSettlementLockForDelete(System.Collections.Generic.List<Model.getSettlementMaster> tcSettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDematTransactionData(string tcDematsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcMethod, string tcTrantype, string tcDepository, string tcExcashsettlementfilter, string tchecklockstatus, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getPhysicalSharesForDelete(string tcPhysicalsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getPhysicalSharesForDelete(string tcPhysicalsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SavePooltoPooltransfer(string tcXmlFilename, System.DateTime tdExecutiondate, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile setDelteFileName(string lcFileName, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string setPhysicaltradesfordelete(string tcXmlFilename, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setPhysicaltradesfordelete(string tcXmlFilename, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDematshareInOutEdit
     {
         public bllDematshareInOutEdit(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getDematShareEditionDet(Model.modDematshareInOutEdit param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getDematShareEditionDet(Model.modDematshareInOutEdit param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDematShareEditionDetZoom(Model.DematshareInOutEditDet listDematEditition) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveDematShareEditionDet(Model.DematshareInOutEditDet listDematEdititionparam, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listDematEditition, Model.modDematshareInOutEdit param, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listdeleteditems) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveDematShareEditionDet(Model.DematshareInOutEditDet listDematEdititionparam, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listDematEditition, Model.modDematshareInOutEdit param, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listdeleteditems) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDerivativeMVM
@@ -1807,7 +1807,7 @@ namespace BLL
         public bllDerivativeMVM(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetbllDerivativeMVMLoad(System.Nullable<int> RecordNum, bool AllRecords, string OptionName, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMVMDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSecurityName(string SecurityCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getSecurityName(string SecurityCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTelnoFen(string SearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetDerivativeMVMMarginOpr(string exchange, string securitycode, System.DateTime appdate, double margin, double AdditionalLong, double AdditionalShort, double SpecialLong, double SpecialShort, System.DateTime ExpiryDate, double ctxtASMmar, string OptionName, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1829,7 +1829,7 @@ namespace BLL
         public bllDigitalContract(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DigtalContract(System.Collections.Generic.List<Model.DigitalContract> _DigCont) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DigtalContractSave(System.Collections.Generic.List<Model.DigitalContract> _DigCont) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDigitalContract(string Clientcode, System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getDigitalContract(string Clientcode, System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDigitalContractClient(System.DateTime StartDate, System.DateTime EndDate, string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1845,9 +1845,9 @@ namespace BLL
     public class bllDirectClientMaster
     {
         public bllDirectClientMaster(Model.modUser CurrentUserObj) { }
-        public string ExProcDirectClientMast(Model.DirectClientMParam vGetProcsDirectclientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDiectDPmaster(string DPMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDosDirectClientMaster(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExProcDirectClientMast(Model.DirectClientMParam vGetProcsDirectclientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDiectDPmaster(string DPMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosDirectClientMaster(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInstitutionalClient(string ClientMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMainClient(string ClientMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1865,7 +1865,7 @@ namespace BLL
     public class bllDistinctValuation
     {
         public bllDistinctValuation(Model.modUser CurrentUserObj) { }
-        public clsZipFile GetDistinctValuation(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDistinctValuation(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpDelDistinctValuation(string UpdatingString, string ROWID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1877,7 +1877,7 @@ namespace BLL
         public Model.clsZipFile getBrokerDetails(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpDetails(Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getDpDetails(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDpDetails(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpLookupDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInternalCode(string InternalCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateBrokerMaster(Model.Paramaters.DpMasterParam vDpMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1906,7 +1906,7 @@ namespace BLL
     {
         public bllEmailFaxAutomate(Model.modUser CurrentUserObj) { }
         public string ClientEmailFaxSave(System.Collections.Generic.List<Model.EmailFaxAutomateSC> loemailfaxupdate, System.Collections.Generic.List<Model.EmailreportlookupSC> loemailfaxinsert, bool saveupdate, string clientcode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<string> getEmailButtonEnDe(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string[] getEmailButtonEnDe(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getEmailFaxAutomate(string tcMainstringClient) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getEmailFaxAutomateGrid(string tcMainstring, bool DosReport, string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1921,8 +1921,8 @@ namespace BLL
     public class bllEmployerMaster
     {
         public bllEmployerMaster(Model.modUser CurrentUserObj) { }
-        public string ExProcEmpMast(Model.EmployerParam vGetProcEmpParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getEmployer(ref string[] RoleButtonArrey, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExProcEmpMast(Model.EmployerParam vGetProcEmpParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getEmployer(ref string[] RoleButtonArrey, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllExcWiseSetupParam
@@ -1976,11 +1976,11 @@ namespace BLL
     {
         public bllExchangeSpanMargin(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile FrrNowVarmargin(System.DateTime tdIlliquiddate, string tcScripmasterfile, string tcBsebhavcopycsvfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getTransactiondateDetails(System.DateTime tdTransactiondate, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getTransactiondateDetails(System.DateTime tdTransactiondate, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Importspanexchangemargin(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExchSpn, System.DateTime tdTransactiondate, ref string message) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile OddLotconversion(System.Collections.Generic.List<Model.getSettlementMaster> Param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveFrrNowVarmargin(System.DateTime tdTransct, string tcSaveFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.clsZipFile> SaveOddlotconversion(System.Collections.Generic.List<Model.getSettlementMaster> SaveParam, string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveOddlotconversion(System.Collections.Generic.List<Model.getSettlementMaster> SaveParam, string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllFTBrokerageExport
@@ -1993,8 +1993,8 @@ namespace BLL
     {
         public bllFTDealerMasterExport(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ExportClientAsianFiles(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.clsZipFile> getBTSTDetails(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDealerclmapping(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBTSTDetails(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDealerclmapping(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFTDealerMasters() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2007,8 +2007,8 @@ namespace BLL
     public class bllFTPrefrenceRiskTempMaster
     {
         public bllFTPrefrenceRiskTempMaster(Model.modUser CurrentUserObj) { }
-        public clsZipFile CheckConcateString(string ConcateString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetFTPrefrenceRiskTempMaster(string tcOptionType, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CheckConcateString(string ConcateString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetFTPrefrenceRiskTempMaster(string tcOptionType, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetFTPrefrenceRiskTempMaster(ModFTPrefRiskTemplate vFTParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2021,7 +2021,7 @@ namespace BLL
         public Model.clsZipFile getfamilyMasterSearch(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFamilyOtherDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFamilySegmentActivation(string vFamilyCode, int p1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SetFamilyDetails(Model.FullFamilyMaster vFamilyParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SetFamilyDetails(Model.FullFamilyMaster vFamilyParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllFinanceDematConfirmation
@@ -2102,7 +2102,7 @@ namespace BLL
         public Model.clsZipFile GroupProfileReportDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ProfileDetailsUpdate(string lcprofileid, string lcfaillogattempt, string lcpwdlifetime, string lcpwdreusetime, string lcpwdreusemax, string lcpwdlocktime, string lcpwdgracetime, string lcapproved, int lnminpswlength, string lcconcurrentsession, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateInsertGroup(string GroupMenuRole, string lcGroupID, string lcGroupName, string lcProfile, string lcSoftwareType, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdatePasswordExpired(string cConfirmPassword) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile UpdatePasswordExpired(string cConfirmPassword) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateUserApproval(string UserlvlAppro, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile UserAuditRepDeatails(string ChkDate, System.DateTime DtFrom, System.DateTime DtTo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UserDetailsUpdate(string lcUserID, string lcUserName, string lcDepartment, string lcPassExpired, string lcPassword, string lcGroupID, string lcLock, string lcBranch, string lcPSID, string lcEmailID, string lcLoginStatus, string lcUserIDStatus, string ldFromDate, string ldToDate, string lcProfileName, string UserAction, string lcFirm, double lnMobile, string lcDormant, string ldDormantdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2116,10 +2116,10 @@ namespace BLL
         public string AddHirerchyMaster(Model.ModHirerchyMaster param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetHierarchyDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string OptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetHirerchyDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetStateAccDetails(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, string tcOptionName, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetStateGstAccDet(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetStateAccDetails(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, string tcOptionName, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetStateGstAccDet(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile HierarchyExcelDet(string tcSearchKey, string tcsubstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveStateGstAcc(Model.modStateGstAcc param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveStateGstAcc(Model.modStateGstAcc param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllHoldingStatement
@@ -2133,8 +2133,8 @@ namespace BLL
     {
         public bllHolidayMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetHoliday(int? RecordNum, bool AllRecords, string cALLEDfOR, string OptionName, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getHolidayDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SetHoliday(System.DateTime HoliDate, string HoliDesc, string HoliMarket, string UserAction, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getHolidayDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SetHoliday(System.DateTime HoliDate, string HoliDesc, string HoliMarket, string UserAction, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllIBTLookup
@@ -2148,9 +2148,9 @@ namespace BLL
     {
         public bllISINMaster(Model.modUser CurrentUserObj) { }
         public string ExProcISINMast(Model.ISINMasterParam vGetProcISINMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile Getcompanylisttbl(int tnAngleselection, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetDosISINMaster(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetISINMasterDetails(string tcMainstring, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Getcompanylisttbl(int tnAngleselection, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosISINMaster(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetISINMasterDetails(string tcMainstring, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllIVRMaster
@@ -2179,7 +2179,7 @@ namespace BLL
         public Model.clsZipFile getCloseOutTranDate(System.DateTime tdTransactiondate, string OptionName, out System.Collections.Generic.List<Model.ModSettleExchMast> _clientList) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetExchangeDetails(string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<Model.clsZipFile> getExpoDemattrans(System.Collections.Generic.List<Model.ExchSpanMarginSC> _listExpoDem, ref string WarningMsg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getImportExchangeTransdate(System.DateTime tdTransactiondate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.clsZipFile> getImportExchangeTransdate(System.DateTime tdTransactiondate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<Model.clsZipFile> getPledgeSetup(System.Collections.Generic.List<Model.ExchSpanMarginSC> _listExpoDem, string OptionName, ref string WarningMsg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ImportBenTransction(System.DateTime tdTransDate, System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ImportExchange(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstExch, string OptionName, out string stErrorMsg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2199,9 +2199,9 @@ namespace BLL
         public Model.clsZipFile Exportpaymentreverse(string tcPaymentfile, string tcDebitAc, string tcJvseriescode, string tcReceiptseriescode, System.DateTime tdTransactiondate, System.DateTime tdJvdate, string tcJvnarrationcode, string tcJvnarration1, string tcJvnarration2, string tcJvnarration3, string tcJvnarration4, System.DateTime tdRecdate, string tcRecNarrationcode, string tcRecnarration1, string tcRecnarration2, string tcRecnarration3, string tcRecnarration4) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Ftodinvar(string tcFilename, string tcOperation, double tnAddpercentage, int tnAddVarToCurrent) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getARBDLConversion(string tcFilename, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, string tcFiletoimport, System.DateTime tdPayoutDate, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.clsZipFile> getArbitrageClients(int tnAngleSelection, System.DateTime tdCloseoutdate, string tcFohavingfilter, string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<Model.clsZipFile> getArbitrageClients(int tnAngleSelection, System.DateTime tdCloseoutdate, string tcFohavingfilter, string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBenInformation(System.DateTime tdBenStkDate, int tnAngleSelection, string tcFiletoimport, int tnBenexchange, string tcFirmfilter, string vOptionType, string tcExchange, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.clsZipFile> getClearingMembers(int tnSimplymergefile, System.DateTime tdCloseoutdate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcPs03file, string tcPs04file) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<Model.clsZipFile> getClearingMembers(int tnSimplymergefile, System.DateTime tdCloseoutdate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcPs03file, string tcPs04file) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDpDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getExchangeMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getExtBankFileInterface(string tcFilename, string tcSeries, string tcBankcode, string tcExchange, string tcNarration1, string tcNarration2, string tcNarration3, string tcNarration4, int tnAngleselection, int tnIgnoreThirdpartychq, string tcFiletype, string tcBanktype, int tnProductcode, string tcFiletoimport, ref Model.clsZipFile vFileDetail, string tcMainFilename, int tnAccountnumberpluscode, int tnPurpose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2230,7 +2230,7 @@ namespace BLL
         public Model.clsZipFile GetCALTATRAContract(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcScripmasterfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getExchangeDetails(string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetImportMarginStatement(string tcFilename, string tcOptionName, System.DateTime tdTransactionDate, System.Collections.Generic.List<Model.GetMarRiskMonitor> lstMarginOption, string tdBenDPID, string strSegment, string strExchange, int iIsMutual, string lcmainfilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getImportPinDtls(string tcFilename, string tcOptionName, string lcmainfilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getImportPinDtls(string tcFilename, string tcOptionName, string lcmainfilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetOpenPositionLimit(string tcOptionName, string tcTransDate, string tcExchange, string tcFilename, string tcFileName1, string tcFileName2) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ImportPTSTInfo(string tcFilename, System.DateTime tdTransactionDate, System.Collections.Generic.List<Model.GetMarRiskMonitor> lstMarginOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile InsertDebarredEntiry(string tcFilename, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2247,7 +2247,7 @@ namespace BLL
     public class bllImportPhysicalClient
     {
         public bllImportPhysicalClient(Model.modUser CurrentUserObj) { }
-        public System.Collections.Generic.List<Model.clsZipFile> Bankmapping(string tcFilename, string tcFirmnumber, string tcOdinResponsefile, int tnIncludedormant, string tcFormOption, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlymodified) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<Model.clsZipFile> Bankmapping(string tcFilename, string tcFirmnumber, string tcOdinResponsefile, int tnIncludedormant, string tcFormOption, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnOnlymodified) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getFirmforODIN() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetImportPhysicalClient(string tcFilename, string tcfirmname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOdin2faexport(string tcFirmnumber, int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnVendornumber, int tnLoginLevel) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2284,7 +2284,7 @@ namespace BLL
         public string ExProcCashTurnbrok(string tcExchcode, string tcBooktype, string tcBooktypecode, int tnVallan, System.DateTime tdTrandate, int tnOptionpremiumcheck, int tnIgnorecustodiantrad, int tnManualoverride, int tnOnlyInst, int tnOnlyFamily, string tcStartfamily, int tnOnlyClient, string tcStartClient, int tnOnlyScrip, string tcStartscrip, int tnInstitutionalmarket, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExProcDataUpdation(string tcfilename, string tcExchcode, string tcgroupcode, int tnvallan, System.DateTime tdSaudadate, string tcScripcode, string tcScripname, string tcBuysell, string tcSaudatype, string tcOperation, int tnProduct, int tnSubProduct, string tcOldClientid, int tnBlockdeal, int tnAllturnbrokY, System.Collections.Generic.List<Model.OrderTradeDet> mCashrestlist, bool tbCashsegment, int tnOldinstmrk, bool tbRunTurnoverBrokerage, bool tbTurnAutoreinitialize, string tcClearexchcode, string tcClearbooktypecode, string tcClearbooktype, int tnClearvallan) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExProcinstunmark(System.Collections.Generic.List<Model.Institutionalsumm> mTradeList) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string ExProcTurnbrokrestoremktproc(string tcOption, string tcxmlfile, System.DateTime tdTrandate, int tnOptionpremiumcheck, int tnIgnorecustodiantrad, int tnManualoverride, int tnOnlyInst, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.String ExProcTurnbrokrestoremktproc(string tcOption, string tcxmlfile, System.DateTime tdTrandate, int tnOptionpremiumcheck, int tnIgnorecustodiantrad, int tnManualoverride, int tnOnlyInst, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBatch() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBlockOmgeoCl(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, ref string tcBlockOmgeo, ref Model.clsZipFile vFileDetail, int tnBlockfile, int tnMenuUniqueID, string tcCashsettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBse6a7afile(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, string tcOddlotbooktypecode, int tnOddlotsettlement, string tcResponsefile, out string tcBSE6a7afile, out Model.clsZipFile vFileDetail, bool IsZoomCall, string[] tcZoomMenuDetails, string tcT1booktypecode, int tnT1Settlement, string tcOddlotT1booktypecode, int tnT1OddlotSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2297,7 +2297,7 @@ namespace BLL
         public Model.clsZipFile Getdefaultdownload() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFilepath(string tcfinancialyear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmbehaviour() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getGstvalues(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<string> getGstvalues(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getinstfamily(string tcExchgroupvallan, System.DateTime tdTransactiondate, string tcFamily, string lcOption, string lcClientlistoption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInstitutionalsumm(string tcExchangecode, string tcBooktype, int tnSettlement, string tcClientfilter, System.DateTime tdTransactiondate, int tnPrintbouncecontract, int tnOnlyfailures, bool tlContbillcombile, string tcExchoperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, int tnstartcontractno, int tnendcontractno, int tnIgnoresubbrok, int tnIgnoreeconfirmation, int tnIgnorefamily, string tcSaudatype, string tcOptionname, int tnTurnoverautorein, int tnRunTurnbrokonrefresh, string tcBooktypecode, int tnManualoverride) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInstnetrate(string tcExchangecode, string tcBooktypecode, string tcNewClientCode, string tcScripCode, string tcBuySell, double tnMarket, int tnQuantity, System.DateTime tdtrandate, int tnProduct) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2308,8 +2308,8 @@ namespace BLL
         public Model.clsZipFile getorderwisedet(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstitutionallot, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, out string tcXMLFileName, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProduct() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSTClient(string tcCashsettlementfilter, string tcExCashsettlementfilter, string tcClientfilter, System.DateTime tdTransactiondate, string tcFileformat, int tnBatchno, string tcExportforprovider, string tcfilepathforFT, string tcfilepathforNSDL, string tcfilepathforNSEIT, bool tbCashsegment, System.Collections.Generic.List<Model.Institutionalsumm> mlist, ref int tnFTcount, ref int tnNSDLcount, ref int tnNSEITcount, ref Model.clsZipFile tcFTfilename, ref Model.clsZipFile tcNSDLfilename, ref Model.clsZipFile tcNSEITfilename, int tnSinglestp, int tnNewformat) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string setLotbrok(string tcXmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdateBulkbrokerage(string tcXmlfilename, System.DateTime tdTransactiondate, bool tlProductchange, int tnProductcode, bool tlCashSegment, bool tlClientcodechange, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.String setLotbrok(string tcXmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.String UpdateBulkbrokerage(string tcXmlfilename, System.DateTime tdTransactiondate, bool tlProductchange, int tnProductcode, bool tlCashSegment, bool tlClientcodechange, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateOmgeoblock(System.Collections.Generic.List<Model.Institutionalsumm> mList, System.DateTime tdTransactionDate, int tnMenuUniqueID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdtCustMrksum(string tcFilename, string tcSaudaType, System.DateTime TdTrandate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2395,20 +2395,20 @@ namespace BLL
     public class bllInvestorGroupMaster
     {
         public bllInvestorGroupMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getInvestorDosFile(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetInvestorGroup(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getInvestorDosFile(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetInvestorGroup(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetInvestorGroup(string InvestorGroupID, string InvestorGroupName, string Address, string City, int Pincode, string State, string Country, string Telephone, string Fax, string EmailID, string PanGir, string Mobile, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllJournalRegister
     {
         public bllJournalRegister(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getBudgetDetails(Model.ModTurnoverSC Param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getBudgetDetails(Model.ModTurnoverSC Param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDosReportJournalvoucher(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, int tncopgReportoutput, int tnFileType, int tncopies, string tcFirmname, string tcfilename, string PreFinancialYear, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getJournalRegister(string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getJournalvoucherRefresh(string tcSubstring, int tnIgnorestartdate, int tnIgnorefirmnumber, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangefilter, int tnParticularbranch, string tcBranchfilter, int tnSpecialjv, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcFirmfilter, string PreFinancialYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getJVSeries(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveBudget(string tcFilename, int inapplybudget, string icstartmonth) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveBudget(string tcFilename, int inapplybudget, string icstartmonth) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllJournalVoucher
@@ -2427,7 +2427,7 @@ namespace BLL
     public class bllLDClassLibrary
     {
         public bllLDClassLibrary(Model.modUser CurrentUserObj) { }
-        public string CommonRolesDetails(string AddRole, string EditRole, string DeleteRole, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CommonRolesDetails(string AddRole, string EditRole, string DeleteRole, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string DeleteLayout(Model.LetterLayout layout) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DownloadFileBll(string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void DuplClientChqNo(string CashBank, string ChequeNo, string VoucherNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2437,7 +2437,7 @@ namespace BLL
         public Model.clsZipFile FiletoClszip(string mZipFileLocation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChartData(string vFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getDepository(string Dpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDepository(string Dpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetExchangeDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getExchfilename(string tcExchange, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, int tnSettlement, out string tcFileFormat) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmDetailsBll(out string p_Error, out string p_DllVersion, out string ReportURI, out string ChatURI, out string tcBrokerName, out string RegAdd1, out string RegAdd2, out string RegAdd3, out string CorrAdd1, out string CorrAdd2, out string CorrAdd3, out bool DuplexEnable, out bool MultiLogin, out int NetTCPPort) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2508,7 +2508,7 @@ namespace BLL
         public System.Collections.Generic.List<string> GetDataMarginexcircallPDF(int tnLatestcircular, System.DateTime tdEnddate, string tcMainstring, string tcSubstring, string tcClispecfilter, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, int tnAngleselection, string tcClientfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, System.DateTime tdVardate, int tnMasterstock, string tcClientNameFilter, int tnExcludeeconfirm, string FileMiddleName, int tnCustomreport, string reportTypeName, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, int tnMasterAsAddition, int tnBenToPoolActual, int tnIgnorecusaaccount, System.DateTime tdBentopoolenddate, int tnIncludelasclientstock, int tnSegment, int tnPersonalvalfactor, int tnUseAgreementNumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMarginEmailDetails(System.DateTime tdTransDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Margincsvexport(int tnDatasessionid, string tcBackend, System.DateTime tdEnddate, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, System.DateTime tdMarketdate, System.DateTime tdVardate, string tcFilepath, ref string tcCsvfile, int tnScripvarmargin) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Marginexcircall(int tnLatestcircular, System.DateTime tdEnddate, string tcMainstring, string tcSubstring, string tcClispecfilter, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, int tnAngleselection, string tcClientfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, System.DateTime tdVardate, int tnMasterstock, string tcClientNameFilter, int tnExcludeeconfirm, string FileMiddleName, int tnCustomreport, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, int tnMasterAsAddition, int tnBenToPoolActual, int tnIgnorecusaaccount, System.DateTime tdBentopoolenddate, int tnIncludelasclientstock, ref System.Collections.Generic.List<string> vXmlFileName, ref Model.clsZipFile ClientDet, ref string loCompanyDetails, int tnSegment, int tnPersonalvalfactor, int tnUseAgreementNumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<string> Marginexcircall(int tnLatestcircular, System.DateTime tdEnddate, string tcMainstring, string tcSubstring, string tcClispecfilter, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, int tnAngleselection, string tcClientfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, System.DateTime tdVardate, int tnMasterstock, string tcClientNameFilter, int tnExcludeeconfirm, string FileMiddleName, int tnCustomreport, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, int tnMasterAsAddition, int tnBenToPoolActual, int tnIgnorecusaaccount, System.DateTime tdBentopoolenddate, int tnIncludelasclientstock, ref System.Collections.Generic.List<string> vXmlFileName, ref Model.clsZipFile ClientDet, ref string loCompanyDetails, int tnSegment, int tnPersonalvalfactor, int tnUseAgreementNumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllMarketRate
@@ -2528,7 +2528,7 @@ namespace BLL
     {
         public bllMasterCreation(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientCount(System.Nullable<int> CurrentRecord, bool AllRecords, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllMasterFileTransmission
@@ -2547,7 +2547,7 @@ namespace BLL
     public class bllMenuLvlSecurity
     {
         public bllMenuLvlSecurity(Model.modUser CurrentUserObj) { }
-        public string ExProcMenuLvlSec(byte[] RoleList, string UserAction, string lcUsername, string lcPassword, string lcConfPassword, string lcProfile, string icpasswordexpire, string iclocked, string icadmin, string lcResetPass, string lcMobile, string lcEmailId) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExProcMenuLvlSec(byte[] RoleList, string UserAction, string lcUsername, string lcPassword, string lcConfPassword, string lcProfile, string icpasswordexpire, string iclocked, string icadmin, string lcResetPass, string lcMobile, string lcEmailId) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getBackImgColr(out string mBackground, out string mForeground, out byte[] vWallpaper, out byte[] MyLogo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMenuDetaila(bool tilemasterForm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getRoleGridDetails(string lcRole, string OpType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2581,24 +2581,24 @@ namespace BLL
     public class bllNBFCPoaClientSlipBMast
     {
         public bllNBFCPoaClientSlipBMast(Model.modUser CurrentUserObj) { }
-        public string ExProcNbfcpoaSlipMast(getNBFCpoaslipParam vGetProcsNbfcpoaParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getNBFCPoaClientSlipBookMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExProcNbfcpoaSlipMast(getNBFCpoaslipParam vGetProcsNbfcpoaParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getNBFCPoaClientSlipBookMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNBFCValuation
     {
         public bllNBFCValuation(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getSebiMtfSqrOff(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, System.DateTime tdLedgerdate, int tnOnlyproductcr, string OptionName, int tnMtfvalfactor, double tnManualvalfactor, System.DateTime tdPreviousDt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSEBQtrlySummary(int tnConsiderassettle, int tnIgnoreinstitution, int tnIgnoreSubbroker, int tnIgnoreclientwithzero) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getSEBQtrlySummary(int tnConsiderassettle, int tnIgnoreinstitution, int tnIgnoreSubbroker, int tnIgnoreclientwithzero) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStrikePriceDtls(string tcExchangeCode, string tcBookType, int tnSettlement, string tcCompCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile MarketRateFile(System.Collections.Generic.List<Model.NBFCValData> lstMisMarketRateData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string NBFCFile(string XmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile NonEligibleScrips(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, string tcExchangeOperation, ref string tcOutputfile, int tnOdinfile, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile RefreshMisMarketRate(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile RefreshNBFCVal(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile RefreshStrikePrice(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, ref string[] RoleButtonArrey, bool tlOptionsatprevclose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveStrikePrice(System.DateTime tdTransactiondate, string tXmlFilename, double tnBonusmultiplier, double tnReductionvalue, string tcExchangeOperation, double tnHavalarate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string RefreshStrikePrice(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, ref string[] RoleButtonArrey, bool tlOptionsatprevclose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveStrikePrice(System.DateTime tdTransactiondate, string tXmlFilename, double tnBonusmultiplier, double tnReductionvalue, string tcExchangeOperation, double tnHavalarate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile setSebiMtfSqrOff(string tcFileName, string tcExchangecode, string tcBooktypecode, string tcExchangeOperation, string tcBooktype, string tcProducttype, System.DateTime tdTransactiondate, int tnSettlement, int tnProductcode, string tcSqExchangecode, string tcSqExchangeOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2625,8 +2625,8 @@ namespace BLL
     public class bllNEATreaminal
     {
         public bllNEATreaminal(Model.modUser CurrentUserObj) { }
-        public string ExProcNeatMast(NEATerminalParam vGetProcNeatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getNEATeminalreg(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExProcNeatMast(NEATerminalParam vGetProcNeatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getNEATeminalreg(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNSEBooktypetransfer
@@ -2666,18 +2666,18 @@ namespace BLL
     {
         public bllNormalBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDosNormalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetNormalBrokerageBrowse(int tnAngelSelection, string tcMainstring, string tcSubstring, string tcOptionType, string tcCalledFor, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetNormalBrokerageUpdate(Model.NormalBrokerageParam vNormalBrokerageParam, string UserAction, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetNormalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetNormalBrokerageBrowse(int tnAngelSelection, string tcMainstring, string tcSubstring, string tcOptionType, string tcCalledFor, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetNormalBrokerageUpdate(Model.NormalBrokerageParam vNormalBrokerageParam, string UserAction, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetNormalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNotesPrefixMaster
     {
         public bllNotesPrefixMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getNotesDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getNotesDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNotesPrefix(int? RecordNum, bool AllRecords, string tcOptionType, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSettlementDetails(string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SetNotesPrefix(string exchange, string booktype, string groupcode, int settlement, string billprefix, string contprefix, string deliprefix, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SetNotesPrefix(string exchange, string booktype, string groupcode, int settlement, string billprefix, string contprefix, string deliprefix, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNotionalProfitLossDer
@@ -2722,8 +2722,8 @@ namespace BLL
         public Model.clsZipFile ExchangeMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<Model.clsZipFile> ExecYearSpanreverse(Model.OffDeCrExeParm vGetOffDeCrExeParm, System.Collections.Generic.List<Model.getSettlementMaster> _lstSettel, out System.Collections.Generic.List<string> lstError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOffsetDrCrDetails(string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string NilBrokerage(string NilBrokerage1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.OffDeCrExeParm> Offsetdrcrexepr(System.Collections.Generic.List<Model.OffDeCrExeParm> vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NilBrokerage(string NilBrokerage1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Offsetdrcrexepr(System.Collections.Generic.List<Model.OffDeCrExeParm> vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SebiMtfOffsetdrcr(Model.OffDeCrExeParm vGetOffDeCrExeParm, ref Model.clsZipFile tcOutputfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SPBulkVouchDel(string tcStarVou, string tcEndVou, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2791,7 +2791,7 @@ namespace BLL
     public class bllPOABeneficiaryStock
     {
         public bllPOABeneficiaryStock(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getDPIDdetails(string lcOptionName, ref string FilePath, ref string FilePathMargPledge) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getDPIDdetails(string lcOptionName, ref string FilePath, ref string FilePathMargPledge) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile PoaBenimpo(System.DateTime tdValuedate, string tcDepository, string tcFilename, string tcPoacode, string strOptionName, string strPOAFileType, int inignoreholidays, int innsdledpm, string lccmainfilename, int lnPersonalFee, string cMarginFileName, string tcMailMarginFileName, int inintraday, int nIgnoreinactive, ref string output, int inindp37file, int nIgnorenonpoa, int inIncludesaturday, int SpeedECSV, int SHCILNSDLPledge) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile setPOAStockinTransit(Model.POAStockinTransit poaStockintransit, out bool POAinTransitValue) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2828,7 +2828,7 @@ namespace BLL
         public bllPaymentDetail(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientDebarred(string tcClientcode, ref bool ReplyMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getGridData(System.DateTime FrmDate, System.DateTime ToDate, string PendingStatus, string tcMainString, string ExcelName, int tnEntirerefno, string tcReferencenumber, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getMutFundNotRegister() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getMutFundNotRegister() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPaymentrelease(string tcClientcode, string tcPannumber, string tcFormStatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string PaymentReq_Save(string _XmlDocument, string tcEntryDoneAt, string tcRequestedBy, string UserAction, string OptionCalled) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SavePendingtoInProcess() { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2839,11 +2839,11 @@ namespace BLL
     public class bllPaymentDetermination
     {
         public bllPaymentDetermination(Model.modUser CurrentUserObj) { }
-        public clsZipFile getBranchCodes() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetExceptionalDealerBranch(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetPaymentDetermination(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getPaymentDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getPaymentSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBranchCodes() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetExceptionalDealerBranch(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetPaymentDetermination(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getPaymentDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getPaymentSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetExceptionalDealerBranch(string FromBranch, string ToBranch, DateTime ValidityDate, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetPaymentDetermiantion(string BranchHOCode, string BankCode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2852,12 +2852,12 @@ namespace BLL
     {
         public bllPaymentDeterminationReport(Model.modUser CurrentUserObj) { }
         public string GetDate(System.DateTime tdTransactiondate, ref string mResult, ref string FOPayindate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.DefaultBankDetails> getLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> lotrfBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getPayDetLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> listBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getRTGSLastCheqNo() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile PaymentDeterminationDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Paytoreleasenormal(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnLoginfirm, string tcSeries, int tnClitypeusd, int tnProdtypeusd, int tnBdrcodeusd, int tnClicatusd, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdCommoditydate, string tcComFirmnumber, double tnSchemeper, int tnDelayedpaycharges, int tnDpcharges, System.DateTime tdDpstartdate, System.DateTime tdDpenddate, double tnBentopoolcharge, double tnIntercharge, double tnOffmarket, System.DateTime tdMarketdate, int tnInpercentage, int tnBothside, int tnPerscriponlyonce, string tcDematfilter, int tnIgnoremaxlogic, int tnRtgsgeneratechequeno, string tcRtgsseries, int tnExcludepoa, System.Collections.Generic.List<Model.DefaultBankDetails> loDefBank, System.Collections.Generic.List<Model.DefaultBankDetails> loTrsBank, string CsvFileName, int tnOnlyIntraday, int tnSpanchargecode, int tnFuturereceipt, int tnExcludeSuspendedscrip, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, int tnTransfermodeclearance, int tnIgnoreAdhoc, int tnIgnorecusaaccount, int tnage, int tnIgnoreNriclient, int tnIgnorePOAValuation, int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreCashVarmargin, int tnIgnoreFundedstocks, int tnExcludeSebimtfledgerbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Paytoreleasesave(string tcPayxmlfile, string tcExchangecode, System.DateTime tdVoucherdate, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, int tnRtgsgeneratechequeno, int tnUseCommonsequence, int tnPurpose, bool lbFiltered) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> lotrfBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getPayDetLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> listBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.DefaultBankDetails> getRTGSLastCheqNo() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string PaymentDeterminationDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string Paytoreleasenormal(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnLoginfirm, string tcSeries, int tnClitypeusd, int tnProdtypeusd, int tnBdrcodeusd, int tnClicatusd, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdCommoditydate, string tcComFirmnumber, double tnSchemeper, int tnDelayedpaycharges, int tnDpcharges, System.DateTime tdDpstartdate, System.DateTime tdDpenddate, double tnBentopoolcharge, double tnIntercharge, double tnOffmarket, System.DateTime tdMarketdate, int tnInpercentage, int tnBothside, int tnPerscriponlyonce, string tcDematfilter, int tnIgnoremaxlogic, int tnRtgsgeneratechequeno, string tcRtgsseries, int tnExcludepoa, System.Collections.Generic.List<Model.DefaultBankDetails> loDefBank, System.Collections.Generic.List<Model.DefaultBankDetails> loTrsBank, string CsvFileName, int tnOnlyIntraday, int tnSpanchargecode, int tnFuturereceipt, int tnExcludeSuspendedscrip, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, int tnTransfermodeclearance, int tnIgnoreAdhoc, int tnIgnorecusaaccount, int tnage, int tnIgnoreNriclient, int tnIgnorePOAValuation, int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreCashVarmargin, int tnIgnoreFundedstocks, int tnExcludeSebimtfledgerbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile Paytoreleasesave(string tcPayxmlfile, string tcExchangecode, System.DateTime tdVoucherdate, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, int tnRtgsgeneratechequeno, int tnUseCommonsequence, int tnPurpose, bool lbFiltered) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPaymentReqImport
@@ -2882,7 +2882,7 @@ namespace BLL
     {
         public bllPledgeCharges(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ExProcPldgeeCharges(Model.WriteOffExProcParam vGetWriteOffExProcExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getPledgeChargesDetail(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getPledgeChargesDetail(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPledgeeMaster
@@ -2896,9 +2896,9 @@ namespace BLL
     public class bllPoacategory
     {
         public bllPoacategory(Model.modUser CurrentUserObj) { }
-        public string ExProcPoacatMast(Model.PoacategoryParam vGetProcPoacatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getContentBranchFamily(int? vRecordnumber, bool AllRecords, bool Combo, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getPoacategory(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExProcPoacatMast(Model.PoacategoryParam vGetProcPoacatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getContentBranchFamily(int? vRecordnumber, bool AllRecords, bool Combo, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getPoacategory(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPortfolioPosition
@@ -2928,7 +2928,7 @@ namespace BLL
         public Model.clsZipFile AutoPositionSquareoff(System.DateTime tdTrandate, System.DateTime tdMarketdate, double tnMinbrokerage, double tnBrokpercent, double tnBelowmktpercent, string tcSqoffmethod, int tnMinSquareoffdebit, int tnPreviousyear, int tnIgnoresebimtf, int tnSebimtfproductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile AutoPositionSquareOffSave(System.DateTime tdDfTranDate, double tnMinBrok, double tnBrokPercentage, double tnSquareOFFValue, double tnBelowMktPercentage, string tcSquareOFFMethod, int tnIgnoreAmount, string lcXmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string Autoposreconcile(System.DateTime tdTrandate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getproduct() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<Model.ModResult> getproduct() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertTransitFunds(string fileName, System.DateTime fundDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile PositionSquareOff(System.DateTime tdCurrentDate, System.DateTime tdMarketdate, System.DateTime tdIlliquiddate, System.DateTime tdPoadate, int tnpreviousyear, int tnIgnoresebimtf, int tnSebimtfproductcode, int tnOnlySebimtf) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2937,7 +2937,7 @@ namespace BLL
     {
         public bllPostingAccountDetails(Model.modUser CurrentUserObj) { }
         public string GetPostAccountDtlUpdate(Model.PostingAccountDetailSC vPostingAccountDetailSC, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetPostingAccount(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcChargeCode, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetPostingAccount(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcChargeCode, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPostingAccountDetail(string tcCallModule, out string vCBDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2966,9 +2966,9 @@ namespace BLL
     public class bllPrePrintedChqSetupWin
     {
         public bllPrePrintedChqSetupWin(Model.modUser CurrentUserObj) { }
-        public string BranchOptProfileUpdate(Model.BranchOperatorProfileParam vBranchOperatorProfileParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile BranchOptProfileUpdate(Model.BranchOperatorProfileParam vBranchOperatorProfileParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBranchOptProfile(string tcOperator, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBrOprProfileBasicDtls() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.getFirmTurnplusbrok> getBrOprProfileBasicDtls() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCBCodeWin() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeSetupWin(string tcBankCode, string tcBranchCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveChequeSetupWin(PrePrintedChqWinSC lst, System.Collections.Generic.List<PrePrintedChqWinSC> lstBank, System.Collections.Generic.List<PrePrintedChqWinSC> lstBranch, bool ChkGlobalSetting) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3002,8 +3002,8 @@ namespace BLL
     public class bllProspClientMast
     {
         public bllProspClientMast(Model.modUser CurrentUserObj) { }
-        public string ExProcProsClientMast(Model.ProspClientMastParam vGetProcPrClientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getProspClientDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExProcProsClientMast(Model.ProspClientMastParam vGetProcPrClientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getProspClientDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllQueryFIIConfDetails
@@ -3018,9 +3018,9 @@ namespace BLL
     public class bllRTGSBankMaster
     {
         public bllRTGSBankMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getBankSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getRTGSBankDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetRTGSBankMaster(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBankSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getRTGSBankDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetRTGSBankMaster(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetRTGSBankMaster(string RTGSBankName, string IFSCCode, string Branch, string City, string State, string RTGSBankAddress, string MICRcode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3124,7 +3124,7 @@ namespace BLL
     {
         public bllSMSuseddefinedmesseage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getSMSUseddefinedmessage(string OptionTyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SMSuseddefinedSave(string SaveFileName, string OptTyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SMSuseddefinedSave(string SaveFileName, string OptTyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSTTAnnexurePrintOut
@@ -3145,8 +3145,8 @@ namespace BLL
     public class bllScripChargesException
     {
         public bllScripChargesException(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetScripChgsException(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcExchCode, string lcScripCode, System.DateTime ldStart_date, string tcOptionType, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetScripChgsExceptionUpdate(Model.ScripChgsExceptionParam vScripChgsExceptionParam, string UserAction, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetScripChgsException(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcExchCode, string lcScripCode, System.DateTime ldStart_date, string tcOptionType, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetScripChgsExceptionUpdate(Model.ScripChgsExceptionParam vScripChgsExceptionParam, string UserAction, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchScripChgsException(string lcSearchstring, string lcSubString, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3222,10 +3222,10 @@ namespace BLL
         public Model.clsZipFile Auditdatabase(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Auditmenu(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnSelectioncriteria, string tcOperator, string tcFirmnumber, string tcFinancialyear, string tcDatastring, string p_UserName, string p_Password, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string AutoCashBank(string p_ComionStr, string p_LoginDet, string p_Str, string p_UserName, string p_Password, string lcDataString, string tcFirmnumber, string tcFinancialyear, ref string p_msg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.DateTime GetCorrectDate(System.DateTime p_tdTransactiondate, string tcFirmnumber, string tcDatastring, string tcUserid, string tcUserpass, string tcFinancialyear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCorrectDate(System.DateTime p_tdTransactiondate, string tcFirmnumber, string tcDatastring, string tcUserid, string tcUserpass, string tcFinancialyear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDebtCredtAnalysis(int tnDatasessionid, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, string tcDbfalias, int tnAngleselection, double tnAmount, string tcBackend, int tnIgnorefirmnumber, string tcMainstring, string tcSubstring, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnTotaldays7, int tnTotaldays8, int tnTotaldays9, int tnTotaldays10, int tnTotaldays11, int tnTotaldays12, System.DateTime tdMarketDate, System.DateTime tdPoadate, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, int tnAgeingasperLD, string tcOption, string tcBranchcode, string tcProductcode, string tcSegment, string lcXmlFileName, string tcFirmfilter, ref string p_Error, int tnIncludepreviousyear, ref Model.clsZipFile ExportFile, int tnIgnorebounced, int tnSebiAgeing, int tnExcludeInstitution, int tnonlyReconciledentries, int tnTerminalcodejoin, ref Model.clsZipFile GridData, ref string tcCashpayindate, ref string tcFopayindate, int tnIncludesetupaccount, int tnAgeingonTransactiondate, ref string tcSebiageingdate, string tcBeneficiarydpid, string tcBeneficiarydpcode, ref string tcSebiageingdateMalphodo, ref string tcCashpayindateMalphodo, ref string tcFopayindateMalphodo, ref string tcMalphodoExpFile, string tcColumnHeader, string tcClientcode, int tnTplus2days, int tnCreatedate, int tnTransfermodeclearance, int tnAgeinginallbucket) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getFirmRights(ref string LoginDateTime, ref Model.clsZipFile clsDisclaimer, ref bool OleClass, ref string EmployeeID, ref string Employeepass, ref string HOLoginIpFilter, ref string PassGrace, ref System.Collections.Generic.List<Model.tblld> tblOTPDet, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSettlementmaster(int tnDatasessionid, int tnAngleselection, string tcDatacriteria, string p_UserName, string p_Password, string tcDatastring, string tcFirmnumber, string tcFinancialyear, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getSettlementmaster(int tnDatasessionid, int tnAngleselection, string tcDatacriteria, string p_UserName, string p_Password, string tcDatastring, string tcFirmnumber, string tcFinancialyear, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object[] getSettlementmaster(int tnDatasessionid, int tnAngleselection, string tcDatacriteria, string p_UserName, string p_Password, string tcDatastring, string tcFirmnumber, string tcFinancialyear, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, ref string p_Error, string[] loSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getsetupparameters(int tnDatasessionid, int tnAngleselection, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object[] getsetupparameters(int tnDatasessionid, int tnAngleselection, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, ref string p_Error, string[] loSystemsetup) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3233,11 +3233,11 @@ namespace BLL
         public Model.clsZipFile LD_AutoPSGLInterface(string p_Str, string tcFinancialyear, string srvSendEmailDet, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile LD_AutoScheduler(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartvallan, int tnEndvallan, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmnumber, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientmasterfilter, int tnIgnoreExtra, string tcDatastring, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnAmount, string tcDbfalias, int tnEntiredate, int tnEntirebranch, string tcBranchcode, string tcSegment, System.DateTime tdTodaydate, int tnSebiturnover, int tnAdjustrefund, string cLdParam1, string cLdParam2, string tcRkDataString, System.DateTime tdAsOnDate, string tcExchange, bool tbTradeOnsameTerm, string tcLocalOutPutDirectory, string tcCalledFrom, string tcRkBranchCode, string tcComputerName, string tcQuerySelection, bool tbTurnOnStrkPrice, bool tbEntireExchange, string tcScripCode, string tcSegmentType, string tcExpiryDate, string tcStrikePrice, string tcOptionType, string tcUserid, string tcUserpass, string tcFinancialyear, string tcOptionName, string tcOperationType, string tcFilePath, int tnCommodity, string tcStockOutputFilename, string tcPositionfile, int tnProductcontrol, int tnEntirecompanies, System.DateTime tdPoadate, bool tlMarginacrosscompanies, bool tlPoastockacrosscompanies, int tnListboxitem, string tcSelectedFirmnumber, bool tlIgnoreprodr, string tcExportdatafor, int tnIgnoresales, int tnVarmargin, int tnDealermaster, int tnDealerFrontendcode, string tcVersioncontrol, int tnRegionsorting, int tnEntirestock, int tnTodelbenefit, int tnHaircut, int tnProductwise, int tnchkPoa, string tcExchOperation, string tcBooktype, string tcGroupcode, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, int tnBalancemargin, int tnProductgroup, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, ref string P_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile LD_Clientinactive(int tnEntiredate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntirebranch, string tcBranchcode, string tcSegment, System.DateTime tdTodaydate, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string tcColCaption, string tcOperationType, string tcFilePath, ref string p_Error, int tnAcrosssegment) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string LD_DebtCrdtSave(string p_Str, string tcFirmnumber, string tcDatastring, string tcUserid, string tcUserpass, string tcFinancialyear, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.DateTime LD_DebtCrdtSave(string p_Str, string tcFirmnumber, string tcDatastring, string tcUserid, string tcUserpass, string tcFinancialyear, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile LD_MarginFundingBreakup(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, int tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatastring, string tcUserid, string tcUserpass, string tcFinancialyear, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnLoginFirmSetting, string tcClientcode, string tcBranchcode, string lcXmlFileName, System.DateTime tdSpandate, int tnTransfermodeclearance, int tnIgnorecusaaccount, int tnAboveage, int tnIgnorePoabenefitflag, System.DateTime tdPoadate, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string LD_MarginFundingriskfactor(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatastring, string tcUserid, string tcUserpass, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnLoginFirmSetting, string lcXmlFileName, string tcFinancialyear, string OptionType, int tnFuturereceipt, ref string p_Error, ref Model.clsZipFile ExpFileDet, string tcFormulatype, int tnExcludeSuspendedscrip, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, int tnTransfermodeclearance, System.DateTime tdTransactiondate, int tnIgnoreAdhoc, int tnIgnorecusaaccount, int tnage, int tnIgnorePOAValuation, int tnDeducttodayqty, System.DateTime tdPoadate, double tnOssalespercent, string tcOption, int tnIgnoreCashVarmargin) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile LD_MarginFundingriskfactorExport(string FileName, string tcFirmFilter, string tcFormulatype, System.DateTime tdTransactiondate, double tnOssalespercent, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string LD_MarginFundingSave(System.DateTime tdStartdate, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string lcXmlFileName, int tnProductgroup, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile LD_MarginFundingSave(System.DateTime tdStartdate, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string lcXmlFileName, int tnProductgroup, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string LD_PayrequestSave(string p_ComionStr, string p_Str, string lcDataString, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile LD_PositionFileExport(string tcDataString, string tcUserid, string tcUserpass, string tcDataCriteria, string tcFirmFilter, System.DateTime tdPOAdate, string tcStockfile, string tcPOAFile, string tcFilePath, string tcFirmnumber, string tcFinancialYear, string tcExportdatafor, int tnPoaSeperateFile, int tnTodelben, int tnPoaseperatefile1, int tnIgnoresales, int tnVarmargin, double tnCreditforsalehaircut, string tcVersioncontrol, int tnBranchsort, int tnEntirestock, string tcStockOutputFilename, string tcPoaOutputFilename, int tnExternalpoa, int tnDeducttodayqty, int tnStocklogic, int tnCfshaircut, int tnIpaddress, string tcAppType, ref string p_Error, ref Model.clsZipFile toGridVal, int tnLoginFirm, int tnSoftwareprovider, int tnActiveclients, int tnNricfs, int tnHasindicator, int tnProductcontrol, string tcBookType, string tcClientFilter, string tcExchangeCode, int tnIgnoreprovider, string tcSelectedFirms, int tnIgnoreFirm, bool tlMarginacrosscompanies, bool tlPoastockacrosscompanies, bool tlIgnoreprodr, int tnNriclearstocks, int tnIgnorePoabenefitflag, int tnPersonalhaircut, int tnIncludemarginstock, int tnIscollateral, int tnProductenabled, int tnCostaverageprice, int tnIgnoreSebimtfmarginstock, int tnIncludeSebimtfmarginstock, int tnSeperateT1stock, int tnStockbifurcation, int tnGlobalaverageprice, int tnPortfolioprice, int tnPoabankseperatefile, double tnPoabankhaircut, int tnClearstocksfornonpoa, int tnAboveage, int tnVaratcfhaircut, int tnPledgeinvocation, System.DateTime tdTransactiondate, int tnIgnoreofferforbuy, System.DateTime tdTranminusdate, int tnPledgenosell, int tnIncludenonpoa, int tnIgnorecusastocks, int tnIgnoreSebimtf, int tnOnlydefaultproduct, int tnIgnorenriclients, double tnSarsforsalehaircut, System.DateTime tdEndTransactiondate, int tnIncludenonpoafreestocks, int tnProductbreakup, int tnGlobalnetaverage, int tnDeliveryAveragePrice, int tnOnlybencusaccount, int Tplus5stockenabled, int tnFastmethod) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile LD_PSGLInterface_2(string p_Str, string tcFinancialyear, out object AbstractEmailDetails, string srvSendEmailDet, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3252,10 +3252,10 @@ namespace BLL
     public class bllSetelmentMaster
     {
         public bllSetelmentMaster(Model.modUser CurrentUserObj) { }
-        public string ExProcSettleMast(Model.SettelmentParam vGetProcSettleParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClearingExchdet(string tcExchange, string tcBooktypecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDosReportSettelmentMaster(string tcExchange, string tcBooktype, int tnFileType, int tncopies, string tcfilename, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSettelmentMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile ExProcSettleMast(Model.SettelmentParam vGetProcSettleParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClearingExchdet(string tcExchange, string tcBooktypecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getDosReportSettelmentMaster(string tcExchange, string tcBooktype, int tnFileType, int tncopies, string tcfilename, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSettelmentMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSettelmentClose
@@ -3316,7 +3316,7 @@ namespace BLL
         public object getProbableBreakAsync(Model.ShortageDeliveryEntity param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProbableShortage(Model.ShortageDeliveryEntity param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProbableShortDosFile(Model.ShortageDeliveryEntity objShortageDeliveryEntity) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSettlementDetails(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getSettlementDetails(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getShortageDelivery(int tnAngleselection, int tnDatasessionid, string tcBackEnd, string tcMainstring, string tcSubstring, int tnOnlymismatch, string tcShortagecriteria, string tcExchangecode, string tcBooktypecode, int tnStartsettlement, string tcNodelfilter, string tcPhysicalfilter, string tcDematfilter, string tcSettlementfilter, string tcExcelFileName, string tcFirmFilter, string tcProductfilter, System.DateTime tdMarketdate, bool p18) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getShortageDeliveryRpt(object AngleSelection, int p1, string p2, string p3, string p4, int p5, object TransactionType, object ExchangeCode, object BookType, object Settlement, object NodelFilter, object PhysicalFilter, object DematFilter, object SettlementFilter, string Empty, string tcProductfilter, System.DateTime tdMarketdate, Model.ShortageDeliveryEntity entity) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getShortDeliveryDosFile(Model.ShortageDeliveryEntity objShortageDeliveryEntity) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3326,7 +3326,7 @@ namespace BLL
     {
         public bllSlipBookMaster(Model.modUser CurrentUserObj) { }
         public string ExProcSlipBookMast(Model.slipbookdetailsParam vGetProcSlipBookExeParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetDosSlipMaster(string ccboDepository, string ccboDepositoryBooktype, string tcfilename, int tncopies, int tnFileType, int nchkentDepo, int nchkentSliptype, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosSlipMaster(string ccboDepository, string ccboDepositoryBooktype, string tcfilename, int tncopies, int tnFileType, int nchkentDepo, int nchkentSliptype, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getslipbook(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3373,7 +3373,7 @@ namespace BLL
     public class bllSpanShortfallMasterDetails
     {
         public bllSpanShortfallMasterDetails(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile Chargecodedet(string tcChargeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string Chargecodedet(string tcChargeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDetail(string tcChargeCode, double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetSpanshortper(Model.ShortFallMasterSC _List, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -3405,7 +3405,7 @@ namespace BLL
         public bllStockLimit(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ExportInspBookofAccounts(System.Collections.Generic.List<Model.InspBookofAcctsSC> _listBookAc, ref string tcBookAcFile, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInspBookofAccounts(System.DateTime tdStartDate, System.DateTime tdEndDate, string PreFinancialYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getStockLimitDetails(System.DateTime tdTransactionDate, ref string tcXmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getStockLimitDetails(System.DateTime tdTransactionDate, ref string tcXmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllStockRecoBenToDel
@@ -3471,29 +3471,29 @@ namespace BLL
         public Model.clsZipFile getClientNames(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientsForDeletion() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMatchingClientNames(string ClientCode, string FirmNumber, string lcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getrmscatlookup(rmscatlookup rmscat, ref string[] RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getrmschildcat() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getrmscatlookup(rmscatlookup rmscat, ref string[] RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getrmschildcat() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSearchWindow(string strFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerm(string tcterminalcode, double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey, string tcoptname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalAccCriteria(string strCondition) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDetails(int? vRecordnumber, bool AllRecords, ref int TotalCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDosFile(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, string strExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string insertfiledirect(Model.filedirectory filedirec, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile insertfiledirect(Model.filedirectory filedirec, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile insertfilefetch(double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey, string CurrCRUDState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertTerminal(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string setrmscatlookup(rmscatlookup rmscat, string tcUseraction, List<rmscatlookup> listselected) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string setrmschildcat(rmschildcat rmschild, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string setTerm(Model.TerminalEntity o, string tcUseraction, string tcoptname, Model.generalsplitmodify splitmodify, Model.LoginMessageMaster _LoginMessageMaster) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setrmscatlookup(rmscatlookup rmscat, string tcUseraction, List<rmscatlookup> listselected) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setrmschildcat(rmschildcat rmschild, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setTerm(Model.TerminalEntity o, string tcUseraction, string tcoptname, Model.generalsplitmodify splitmodify, Model.LoginMessageMaster _LoginMessageMaster) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateTerminal(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTerminalBrokerage
     {
         public bllTerminalBrokerage(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetDosTerminalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosTerminalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetTerminalBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetTerminalBrokerageUpdate(Model.TerminalBrokerageParam vTerminalBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetTerminalBrokerageUpdate(Model.TerminalBrokerageParam vTerminalBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetTerminalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3506,9 +3506,9 @@ namespace BLL
     public class bllTradingmemberMaster
     {
         public bllTradingmemberMaster(Model.modUser CurrentUserObj) { }
-        public string ExProcTradingmemberMast(Model.TradingMemberParam vGetProcsTradingMemParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExProcTradingmemberMast(Model.TradingMemberParam vGetProcsTradingMemParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getTradingmemberMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getTraidingClientDetails(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getTraidingClientDetails(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTransBillDataCheck
@@ -3520,7 +3520,7 @@ namespace BLL
     public class bllTransactionBook
     {
         public bllTransactionBook(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile Autoholdsettlementinstruction(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreArstatus, System.DateTime tdExecutiondate, string tcDepository, int tnAcrossExchange, int tnIgnoreauction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string Autoholdsettlementinstruction(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnoreArstatus, System.DateTime tdExecutiondate, string tcDepository, int tnAcrossExchange, int tnIgnoreauction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Basket(string tcExchgroupvallan, string tcClientfilter, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile FoTradeconfirmation(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string tcTradefile, string tcBooktype, string tcExchangeOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile geFundSecurtiClient(DateTime tdTrandate, DateTime tdVoucherDate, int tnBatchnumber, string tcClientcode, DateTime tdEndDate, bool IsRaiseException) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3546,12 +3546,12 @@ namespace BLL
         public Model.clsZipFile getPledgeRegister(System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSaudaregisterRefresh(int tnAngleselection, string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdTransactiondate, string Option, int tnZeroBrokerage, System.DateTime DtStartDate, System.DateTime DtEndDate, bool tlIgnoreDate, int tcselection, int tnIgnoreLMS, int tnIgnoreNRI, int tnIgnoreSEBIMTF, Model.SauRegParam _SauRegParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTransactionDetails(System.DateTime tdTransactiondate, string Optiontyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Intersettlementinstruction(string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, System.DateTime tdExecutiondate, string tcDematLesssettlementfilter, int tnCdslGrossPayin, int tnNsdlGrosspayin, int tnBenTransfer, int tnPoaTransfer) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string Intersettlementinstruction(string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, System.DateTime tdExecutiondate, string tcDematLesssettlementfilter, int tnCdslGrossPayin, int tnNsdlGrosspayin, int tnBenTransfer, int tnPoaTransfer) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile PoaTransfer(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDematsettlementfilter, System.DateTime tdTransactiondate, string tcDepository, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string PoaTransferadd(string tcInstructionxmlfile, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveAutoholdtransfer(string tcXmlFilename, System.DateTime tdTransactiondate, bool tbtransferholdtoBen, System.DateTime tdExecutiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveAutoholdtransfer(string tcXmlFilename, System.DateTime tdTransactiondate, bool tbtransferholdtoBen, System.DateTime tdExecutiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveAutointersettleinst(Model.ModBreakupParamSC _Param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveDematReqRegister(string tcDematReqFile, System.DateTime tdTransactiondate, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveDematReqRegister(string tcDematReqFile, System.DateTime tdTransactiondate, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SavePendingtoInProcess() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SaveSebiExcep(Model.ModBreakupParamSC _Param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string saveSEBIMtfOTP(string cTradexmlfile, string tcMachineIP, string tcDoneAt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3569,8 +3569,8 @@ namespace BLL
     public class bllTransactions
     {
         public bllTransactions(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getTransactionDosFile(string ClientCode, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getTransactions(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, int tnStockExchangeCode, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getTransactionDosFile(string ClientCode, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getTransactions(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, int tnStockExchangeCode, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetTxnReportName(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3624,7 +3624,7 @@ namespace BLL
     public class bllUccRegistration
     {
         public bllUccRegistration(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile CreateKraUccfile(System.Collections.Generic.List<Model.GetFirmMaster> lstFirm, string tcxmlfilename, string tcExportType, int tnClientSelection, int tnOnlyUnexported, int tnEntireBranch, string tcBranchcode, string tcStartClient, string tcEndClient, int tnIgnoreInactivecl, int tnonlyModified, bool tlKra, bool tlFatca, string tcClientCategory, out System.Collections.Generic.List<string> lcOutFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string CreateKraUccfile(System.Collections.Generic.List<Model.GetFirmMaster> lstFirm, string tcxmlfilename, string tcExportType, int tnClientSelection, int tnOnlyUnexported, int tnEntireBranch, string tcBranchcode, string tcStartClient, string tcEndClient, int tnIgnoreInactivecl, int tnonlyModified, bool tlKra, bool tlFatca, string tcClientCategory, out System.Collections.Generic.List<string> lcOutFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<Model.clsZipFile> CreateUCCFile(string tcXmlfile, int tnSelectiveclient, int tnOnlyUnexported, int tnOnlyPAN, int tnEntireBranch, string tcBranchcode, string tcStartClient, string tcEndClient, int tnBatchnumber, int tnIgnoreInactivecl, int tnCompulsorybank, int tnBulkModification, int tnClearExportedcl, int tncashorderivative, int tnonlyModified, int tnBankBranch, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnBulkEmailmobilemodification, int tnUIDUpdation, int tnCommodityItemsTradingstatus, bool tbAPIlink, System.Collections.Generic.List<Model.tblld> _mlist, int tnBulkIncome, int tnAccountclosure, int tnBseCustodian) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExecuteUccResponce(string tcFirmnumber, string tcExchOperation, string tcResponcefile, bool tlKraucc) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBranch() { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3637,10 +3637,10 @@ namespace BLL
     public class bllUltimateStatusDelivery
     {
         public bllUltimateStatusDelivery(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getGeneralUltimateStatusDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getNetFinalClientList(int _Angleselection, string _Ordercriteria, string _MainString, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getNetFinalDelivery(int tnAngleselection, string tcFirmFilter, System.DateTime tdStartdate, int tnProductgroup, string tcClientfilter, string tcScripfilter, int tnLoginfirm, string _ProductFilter, int tnOnlymismatch, bool IsDashBoad) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getUltimateDosFile(string ClientCode, Model.UltimateStatusDeliveryCriteria objUltimateStatusDeliveryCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getGeneralUltimateStatusDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getNetFinalClientList(int _Angleselection, string _Ordercriteria, string _MainString, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getNetFinalDelivery(int tnAngleselection, string tcFirmFilter, System.DateTime tdStartdate, int tnProductgroup, string tcClientfilter, string tcScripfilter, int tnLoginfirm, string _ProductFilter, int tnOnlymismatch, bool IsDashBoad) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getUltimateDosFile(string ClientCode, Model.UltimateStatusDeliveryCriteria objUltimateStatusDeliveryCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllUnMarkBankRecon
@@ -3673,22 +3673,22 @@ namespace BLL
     {
         public bllUserConfig(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetAllTemplates() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCompanyMastertDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public byte[] GetCompanyMastertDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public byte[] GetFormDefaultParam(string cOptionName, int nReportCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetReportSettings() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public byte[] getUserConfigDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.OffDeCrExeParm> getUserConfigDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SendForgetPassword(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom, out string vVerificationCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.Dictionary<string, string> SendOTP(string cUserID, string cFirmNumber, Model.OtpMedium cOtpMedium) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetUserPassword(string cUserID, string cUserName, string cFirmNumber, string cPassword, string cVerificationCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void UpdateSelectedTemplate(int ID, string lcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void UserConfig(Model.Login.modUserConfig UserConfig1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.modUser WELTEZASingleSign(string Token, string WELTEZAFirmNo, string WELTEZAFayear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public modUser WELTEZASingleSign(string Token, string WELTEZAFirmNo, string WELTEZAFayear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllValidateBillDataGeneration
     {
         public bllValidateBillDataGeneration(Model.modUser CurrentUserObj) { }
-        public string GlobalBillDataGeneration(System.Collections.Generic.List<Model.BillDataGenerationEntity> _objBillDataGenerationEntity) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.String GlobalBillDataGeneration(System.Collections.Generic.List<Model.BillDataGenerationEntity> _objBillDataGenerationEntity) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.String ValidateBillDataGeneration(Model.BillDataGenerationEntity _objBillDataGenerationEntity, bool p1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3696,8 +3696,8 @@ namespace BLL
     {
         public bllVoucharSeriesMaster(Model.modUser CurrentUserObj) { }
         public string ExProcVovSeriesMast(Model.GetVoucharSeriesParam vGetProcVovSeriesMastExeParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getVovSeriesMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getVovSeriesMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllWebPortalAuthentication
@@ -3774,7 +3774,7 @@ namespace BLL
         public Model.clsZipFile getcanaraexport(string tcfilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCanclibank(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getdealerrank(Model.dealerranking vparam, out string lcFilename, out Model.clsZipFile tcdealerfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getMFscripexchange(Model.modmutualfundSM vmutualfsm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getMFscripexchange(Model.modmutualfundSM vmutualfsm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllstocklimitviolation

@@ -248,6 +248,10 @@ def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, 
         if types[i] is None:
             unresolved.append(f'{os.path.relpath(path, SRC)}:{line}: {cls[1]}.{method} arg {i} `{args[i].strip()}`')
             types[i] = 'object'
+    # the value is assigned to a variable: its declared type is what the caller needs
+    mm = re.search(r'([\w.]+)\s*=\s*\(?\s*$', b[max(0, lhs_pos - 200):lhs_pos])
+    t = mm and declared_type(mm.group(1).split('.')[-1], folder, path, call_start)
+    if t and canon(t) not in ('object', 'Object'): ret = t
     if ret is None:
         ret = 'object'
         mm = re.search(r'([\w.]+)\s*=\s*\(?\s*$', b[max(0, lhs_pos - 200):lhs_pos])
@@ -322,10 +326,10 @@ for ns, items in sorted(by_ns.items()):
             used.add(shape)
             cs = sorted(cs, key=lambda c: -c.score)
             sigs = []
-            for c in cs:
-                if c.score < cs[0].score and sigs: continue
+            for c in cs:   # call sites passing other types get their own overload
                 pt = tuple(canon(t) for m, t, n in c.args)
                 if any(pt == s[1] for s in sigs): continue
+                if c.score < cs[0].score and any(canon(t) == 'object' for m, t, n in c.args): continue
                 sigs.append((c, pt))
             for c, pt in sigs:
                 ps = ', '.join((m + ' ' if m else '') + f'{t} {n}' for m, t, n in c.args)
