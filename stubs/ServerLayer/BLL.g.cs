@@ -47,6 +47,15 @@ namespace BLL
         public Model.clsZipFile getProdForBookType() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class BLLBranchGrpMaster
+    {
+        public BLLBranchGrpMaster(Model.modUser CurrentUserObj) { }
+        public string DelBranchGrp(string tcCtclBrCode, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBranchGrpMaster(string OptionName, ref string[] RoleButtonArrey, ref string lcResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBranchGrpMaster(out System.Collections.Generic.List<string> RoleButton, out string lcResult, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertBrGroup(string tcCtclBrCode, string tcAdminGrpCode, string OptionName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class BLLBreakupAutoDemat
     {
         public BLLBreakupAutoDemat(Model.modUser CurrentUserObj) { }
@@ -66,6 +75,13 @@ namespace BLL
         public string CreateBulkZip(string FilePath) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBulkdealdetails(string lcCashSettleFilter, double lnBulkPerc, string lcMainString, string lcSubstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getExchangeOfDate(System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BLLCTCLIPMaster
+    {
+        public BLLCTCLIPMaster(Model.modUser CurrentUserObj) { }
+        public clsZipFile getCTCLIPMaster(string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveCTCLIPMast(string tcOptionName, string tcAction, string tcIpAddr, string tcBranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLCTCLTerminalBrok
@@ -170,6 +186,13 @@ namespace BLL
         public Model.clsZipFile getExtraChargesDosFile(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirmFilter, string ctxtFileName, int tnCopies, int lnOption, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, string lcClientCode, string lcClientName, string OptionType, string tnReportOutput, int tnEntireproduct, string tnProductcode, string tcBookTypeName, string lcReportType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class BLLDalvezoCMView
+    {
+        public BLLDalvezoCMView(Model.modUser CurrentUserObj) { }
+        public clsZipFile getClientDetailView(Model.ModClient client) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientView() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class BLLDalvezoInterface
     {
         public BLLDalvezoInterface(Model.modUser CurrentUserObj) { }
@@ -189,6 +212,13 @@ namespace BLL
         public BLLDefaulterTag(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientdefaulter(System.DateTime dtTrDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string updateDefTag(System.Collections.Generic.List<string> lstDefaulter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BLLDelChk
+    {
+        public BLLDelChk(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile DosDelChkFileCreation(string cZipFileName, string calledFor, int tnCopies, string CompName, string tcOutputFilename, DateTime tcTransactionDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDeliverybrokeragecheck(string tcSettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLDematBal
@@ -248,13 +278,27 @@ namespace BLL
     {
         public BLLFrontEndPreference(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetFrontendTempData() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getInstrumentData() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<clsZipFile> getPreferenceData(string fileName, Model.FEFilterParam oFEFilter, bool applyForAllClient) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertPreferenceDetails(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveData(Model.ModFEPreferenceDetails mTempSetting, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BLLGetTurnOver
+    {
+        public BLLGetTurnOver(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetTurnover(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, string tcFirmFilter, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchFilter, string tcDbfalias, string tcTransactiontype, string OptType, string tcSorting, string tcProductFilter, int tnEntireProduct, int tnIncludeotherincome, int tnTopXnumber, int tnMethodtype, string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getTurnOverDosFile(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, string p_XmlFileName, string ctxtFileName, int tnCopies, int lnOption, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, string tcFirmFilter, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchFilter, string OptType, string tnReportOutput, string tcProductFilter, int tnEntireProduct, int tnIncludeotherincome, int tnTopXnumber, int tnMethodtype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLGlobalSettings
     {
         public BLLGlobalSettings(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetGlobalSelectionDetails(string selectionCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<clsZipFile> GetMarginDetails(string fileName, string tcPeriodicity, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireFamily, string tcFamilyfilter, int tnEntiredealer, string tcDealerfilter, int tnEntireteam, string tcTeamfilter, int tnEntireintroducer, string tcIntrofilter, int tnEntireRelationship, string tcRelationfilter, int tnEntiresubfamily, string tcSubfamilyfilter, int tnSoftwareprovider, short tnignoreswprovider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetPeriodicity(int ctclSoftwareProvider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertMarginDetails(string fileName, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string QuickSave(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLGlobaloffset
@@ -449,7 +493,12 @@ namespace BLL
     {
         public BLLStateWiseStamp(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getcommodityDet(string tcExch, string tcState, string tcSearchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getDisplayJvInvoicenumber(string tcState, string tcFromDate, string tcToDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getGenerateJvInvoicenumber(string tcState, string tcFromDate, string tcToDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStatelookup() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getStateWiseStamp(string ExchCode, string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertUpdateComDet(System.Collections.Generic.List<Model.StateWiseStampSC> lstDetails) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SetStateWiseStamp(System.Collections.Generic.List<Model.StateWiseStampSC> lstState, string ExchCode, string lClientDet) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLThirdPartyChq
@@ -478,6 +527,13 @@ namespace BLL
     {
         public BLLUnRecoEntries(Model.modUser CurrentUserObj) { }
         public string UnRecoEntries(string VoucherSer) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BLLUsedUnusedCheque
+    {
+        public BLLUsedUnusedCheque(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getusedunusedchequedetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getusedunusedDosFile(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLValtetoScheduler
@@ -703,6 +759,7 @@ namespace BLL
         public bllAuditDailyHit(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DailyHit(Model.modDailyHitParam DailyHitParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile EntireMenuOperatorLoaded(System.DateTime dtFromDate, System.DateTime dtToDate, string cSoftwareType, string cFiredFrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SoftwareType() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAutoBeneficiary
@@ -1212,6 +1269,8 @@ namespace BLL
         public bllCategoryMaster(Model.modUser CurrentUserObj) { }
         public string ExProcCategoryMast(Model.CategoryParam vGetProcCategoryParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCategoryDetails(string Option, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertUpdateAppPerson(int Noptionprovider, string Cregionhead, string Crmchead, string Cceohead, string Cstockhead, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertUpdateChqRetMaster(string returncode, string statusI, string statusII, string statusIII, string Finalstatus, int DefaultStatus, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllChExecDate
@@ -1550,8 +1609,13 @@ namespace BLL
     public class bllCompBookTyp
     {
         public bllCompBookTyp(Model.modUser CurrentUserObj) { }
+        public clsZipFile getCourierGridDetails(string tcCourierCode, System.DateTime tdCourierdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getCouriermaster(string tcOrdercriteria, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getCouriermasterdaytoday(string tcOrdercriteria, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripCodedetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int Count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getScripexbooktype(string tcScripcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripexbooktype(string tcCode, string tnMarket, string tcScripcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertUpCorierDispatch(string CourierFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string Scripexbooktypeadd(string tcScripcode, string tcScripxmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ScripSearch(string tcmainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1712,6 +1776,14 @@ namespace BLL
         public Model.clsZipFile GetDebarredAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDebarredDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateDebarredEntity(DebarredEntityParam vDebarredEntity, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllDebtCredtAgeing
+    {
+        public bllDebtCredtAgeing(Model.modUser CurrentUserObj) { }
+        public string DebtCrdtSave(string p_Str, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDebtCredtAnalysis(int tnDatasessionid, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, string tcDbfalias, int tnAngleselection, double tnAmount, string tcBackend, int tnIgnorefirmnumber, string tcMainstring, string tcSubstring, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnTotaldays7, int tnTotaldays8, int tnTotaldays9, int tnTotaldays10, int tnTotaldays11, int tnTotaldays12, System.DateTime tdMarketDate, System.DateTime tdPoadate, int tnAgeingasperLD, string tcFirmfilter, string tcActiveClients, ref string p_Error, ref string lcXmlFileName, ref string[] RoleButtonArrey, ref string tcSebiageingdate, string tcColumnHeader, int tnIncludepreviousyear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getMasterDetails(string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDelSebiPayout
@@ -1882,6 +1954,14 @@ namespace BLL
         public Model.clsZipFile GetInternalCode(string InternalCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateBrokerMaster(Model.Paramaters.DpMasterParam vDpMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateDpMaster(DpMasterParam vDpMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllDuplicateID
+    {
+        public bllDuplicateID(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetBranch(string lcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDuplicateID(int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, int tnAngleselection, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDuplicateIDDosFile(int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string p_xmlfile, string lctxtfilename, int tncopies, string lctelnofen, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllEarlyPayIn
@@ -2326,10 +2406,12 @@ namespace BLL
     {
         public bllInstrumentMaster(Model.modUser CurrentUserObj) { }
         public string ExProcInstrumentMast(Model.InstrumentMaterParam vGetProcsInstruMastParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getChequeBounceBoxMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDosInstMast(string tcfilename, int tncopies, int tnFileType, string tcFirmname, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getHSNDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInstrumentDetails(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertHSNDetails(double nHSNCode, double nSACCode, double nCGSTPercent, double nSGSTPercent, double nIGSTPercent, double nUGSTPercent, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertUpdateChqBox(string cboxseries, int nboxfull, int ntotalentriesallowed, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllInstutionalXLSConfirmation
@@ -2435,6 +2517,7 @@ namespace BLL
         public Model.clsZipFile ExecuteGetLayout(string reportCode, string reportName, string cSoftwaretype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ExecuteGetLayoutLetter(string reportCode, string reportName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile FiletoClszip(string mZipFileLocation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getAdvanceSelection() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChartData(string vFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDepository(string Dpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2802,6 +2885,9 @@ namespace BLL
         public string GetPOAIDDetails(Model.POAIDMasterEntity vPOAIdParam, string UserAction, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPOAIdDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPOAIdMaster(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetSubProductDetails(Model.SubProductMasterSC vSubProductParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetSubProductMaster(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSubProductMaster(out int count, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPOAPayin
@@ -3063,6 +3149,14 @@ namespace BLL
         public string SetReferenceMaster(Model.getReferenceMaster vReferenceMasterParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllRegionalMaster
+    {
+        public bllRegionalMaster(Model.modUser CurrentUserObj) { }
+        public string ExProcRegionalMast(Model.RegionalMasterParam vGetProcRegionalParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getRegionalDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getZonalCode(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllRelRiskFact
     {
         public bllRelRiskFact(Model.modUser CurrentUserObj) { }
@@ -3079,6 +3173,15 @@ namespace BLL
         public bllRelationshipMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetRelationshipMaster(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetRelationshipMaster(Model.GetRelationshipMaster vRelationshipMasterParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllRenbevexFrontendpref
+    {
+        public bllRenbevexFrontendpref(Model.modUser CurrentUserObj) { }
+        public clsZipFile getExchRule(int tnctclsoftware, string lcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetExportedClforFrontendPref(int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireFamily, string tcFamilyfilter, int tnEntiredealer, string tcDealerfilter, int tnEntireteam, string tcTeamfilter, int tnEntireintroducer, string tcIntrofilter, int tnEntireRelationship, string tcRelationfilter, int tnEntiresubfamily, string tcSubfamilyfilter, int tnSoftwareprovider, string tcComFirmnumber, string tcPeriodicityfilter, string tcVersionControl, int tnTemplateselection) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getrelifrontendprf(string tcPeriodicity, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireFamily, string tcFamilyfilter, int tnEntiredealer, string tcDealerfilter, int tnEntireteam, string tcTeamfilter, int tnEntireintroducer, string tcIntrofilter, int tnEntireRelationship, string tcRelationfilter, int tnEntiresubfamily, string tcSubfamilyfilter, int tnSoftwareprovider, int tnTemplateselection) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateFrontendpre(string tcFilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllRequestProcessMaster
@@ -3364,7 +3467,9 @@ namespace BLL
     public class bllSpanPickupMaster
     {
         public bllSpanPickupMaster(Model.modUser CurrentUserObj) { }
+        public clsZipFile ChargeCodeSearch(string tcmainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSpanPickup(string tcChargeCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSpanPickUpDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ModifySpanData(System.Collections.Generic.List<Model.SpanPickup> _lstSpanData, string UserOperation, string oldChargCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SpanPickupData(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SpanPickupExcel(System.Nullable<int> p0, bool p1, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3698,6 +3803,14 @@ namespace BLL
         public string ExProcVovSeriesMast(Model.GetVoucharSeriesParam vGetProcVovSeriesMastExeParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getVovSeriesMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllWMSDetails
+    {
+        public bllWMSDetails(Model.modUser CurrentUserObj) { }
+        public clsZipFile get2or3dpdetails(string Clientcode, string Optiion) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string WMSUpdateData(string FileName, string Optiion) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllWebPortalAuthentication

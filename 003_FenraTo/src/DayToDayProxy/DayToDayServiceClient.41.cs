@@ -59,12 +59,12 @@ namespace FenraTo.DayToDayProxy {
                 /// or removed after the call started still decides whether the event fires.
                 /// </summary>
                 public void Raise() {
-                    if (call.andb.abnn != null) {
+                    if (call.andb.RefreshStrikePriceCompleted != null) {
                         // The object array is positional: the event args read index 0 as the
                         // result and index 1 as the role buttons. RoleButton is read now, at
                         // dispatch time, so a later call on the same client may already have
                         // replaced it. The false argument marks the call as not cancelled.
-                        call.andb.abnn.Invoke(call.andb, new RefreshStrikePriceCompletedEventArgs(new object[] { mResult, call.andb.RoleButton }, _Exception, false, call.userState));
+                        call.andb.RefreshStrikePriceCompleted.Invoke(call.andb, new RefreshStrikePriceCompletedEventArgs(new object[] { mResult, call.andb.RoleButton }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -112,8 +112,8 @@ namespace FenraTo.DayToDayProxy {
                 public string mResult;
                 
                 public void Raise() {
-                    if (call.client.abno != null) {
-                        call.client.abno.Invoke(call.client, new SaveStrikePriceCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.SaveStrikePriceCompleted != null) {
+                        call.client.SaveStrikePriceCompleted.Invoke(call.client, new SaveStrikePriceCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -165,8 +165,8 @@ namespace FenraTo.DayToDayProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if (call.client.abnp != null) {
-                        call.client.abnp.Invoke(call.client, new getScripDemergerCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.getScripDemergerCompleted != null) {
+                        call.client.getScripDemergerCompleted.Invoke(call.client, new getScripDemergerCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -218,8 +218,8 @@ namespace FenraTo.DayToDayProxy {
                 public string mResult;
                 
                 public void Raise() {
-                    if (call.client.abnq != null) {
-                        call.client.abnq.Invoke(call.client, new getScripDemergerSaveCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.getScripDemergerSaveCompleted != null) {
+                        call.client.getScripDemergerSaveCompleted.Invoke(call.client, new getScripDemergerSaveCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -265,8 +265,8 @@ namespace FenraTo.DayToDayProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if (call.client.abnr != null) {
-                        call.client.abnr.Invoke(call.client, new GetChangeExecdateDetCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.GetChangeExecdateDetCompleted != null) {
+                        call.client.GetChangeExecdateDetCompleted.Invoke(call.client, new GetChangeExecdateDetCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -314,8 +314,8 @@ namespace FenraTo.DayToDayProxy {
                 public bool mResult;
                 
                 public void Raise() {
-                    if (call.client.abns != null) {
-                        call.client.abns.Invoke(call.client, new SaveChangeExecDateCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.SaveChangeExecDateCompleted != null) {
+                        call.client.SaveChangeExecDateCompleted.Invoke(call.client, new SaveChangeExecDateCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -358,8 +358,8 @@ namespace FenraTo.DayToDayProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if (call.client.abnt != null) {
-                        call.client.abnt.Invoke(call.client, new getDeleteStockTransferCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.getDeleteStockTransferCompleted != null) {
+                        call.client.getDeleteStockTransferCompleted.Invoke(call.client, new getDeleteStockTransferCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -398,8 +398,8 @@ namespace FenraTo.DayToDayProxy {
                 public string mResult;
                 
                 public void Raise() {
-                    if (call.client.abnu != null) {
-                        call.client.abnu.Invoke(call.client, new setDeleteStockTransferCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.setDeleteStockTransferCompleted != null) {
+                        call.client.setDeleteStockTransferCompleted.Invoke(call.client, new setDeleteStockTransferCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -440,8 +440,8 @@ namespace FenraTo.DayToDayProxy {
                 public string mResult;
                 
                 public void Raise() {
-                    if (call.client.abpv != null) {
-                        call.client.abpv.Invoke(call.client, new saveSEBIMtfOTPCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.saveSEBIMtfOTPCompleted != null) {
+                        call.client.saveSEBIMtfOTPCompleted.Invoke(call.client, new saveSEBIMtfOTPCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -484,8 +484,8 @@ namespace FenraTo.DayToDayProxy {
                 public string mResult;
                 
                 public void Raise() {
-                    if (call.client.abnv != null) {
-                        call.client.abnv.Invoke(call.client, new SavePooltoPooltransferCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.SavePooltoPooltransferCompleted != null) {
+                        call.client.SavePooltoPooltransferCompleted.Invoke(call.client, new SavePooltoPooltransferCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -528,10 +528,10 @@ namespace FenraTo.DayToDayProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if (call.client.abnw != null) {
+                    if (call.client.getPledgeChargesDetailCompleted != null) {
                         // Index 1 of the args array is the shared RoleButton field as it stands
                         // when the dispatcher runs this.
-                        call.client.abnw.Invoke(call.client, new getPledgeChargesDetailCompletedEventArgs(new object[] { mResult, call.client.RoleButton }, _Exception, false, call.userState));
+                        call.client.getPledgeChargesDetailCompleted.Invoke(call.client, new getPledgeChargesDetailCompletedEventArgs(new object[] { mResult, call.client.RoleButton }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -570,8 +570,8 @@ namespace FenraTo.DayToDayProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if (call.client.abnx != null) {
-                        call.client.abnx.Invoke(call.client, new ExProcPldgeeChargesCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.ExProcPldgeeChargesCompleted != null) {
+                        call.client.ExProcPldgeeChargesCompleted.Invoke(call.client, new ExProcPldgeeChargesCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -609,8 +609,8 @@ namespace FenraTo.DayToDayProxy {
                 public string mResult;
                 
                 public void Raise() {
-                    if (call.client.abny != null) {
-                        call.client.abny.Invoke(call.client, new getDepositoryCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.getDepositoryCompleted != null) {
+                        call.client.getDepositoryCompleted.Invoke(call.client, new getDepositoryCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }

@@ -22,8 +22,8 @@ namespace FenraTo.MISReportProxy {
                     // subscribed. The result, any captured exception and the caller's state are
                     // wrapped in a single-element result array, as the completed-event args
                     // expect.
-                    if ((this.askw.asku.acwk != null)) {
-                        this.askw.asku.acwk(this.askw.asku, new SaveMailBodyCompletedEventArgs(new object[] {
+                    if ((this.askw.asku.SaveMailBodyCompleted != null)) {
+                        this.askw.asku.SaveMailBodyCompleted(this.askw.asku, new SaveMailBodyCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.askw.userState));
                     }
                 }
@@ -111,10 +111,10 @@ namespace FenraTo.MISReportProxy {
                     // The handler is read when Raise runs on the UI thread, not when the work
                     // started. A handler removed in between is not called, and one added in
                     // between is.
-                    if ((this.owner.asky.acwl != null)) {
+                    if ((this.owner.asky.InsertClientTransferCompleted != null)) {
                         // Cancelled is always false because no cancellation path exists. userState
                         // is passed back unchanged, so callers can tell overlapping runs apart.
-                        this.owner.asky.acwl(this.owner.asky, new InsertClientTransferCompletedEventArgs(new object[] {
+                        this.owner.asky.InsertClientTransferCompleted(this.owner.asky, new InsertClientTransferCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -189,8 +189,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.aslc.acwm != null)) {
-                        this.owner.aslc.acwm(this.owner.aslc, new FambrokmthCompletedEventArgs(new object[] {
+                    if ((this.owner.aslc.FambrokmthCompleted != null)) {
+                        this.owner.aslc.FambrokmthCompleted(this.owner.aslc, new FambrokmthCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -250,8 +250,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.aslg.acwn != null)) {
-                        this.owner.aslg.acwn(this.owner.aslg, new RobrokmthCompletedEventArgs(new object[] {
+                    if ((this.owner.aslg.RobrokmthCompleted != null)) {
+                        this.owner.aslg.RobrokmthCompleted(this.owner.aslg, new RobrokmthCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -299,8 +299,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.aslk.acwo != null)) {
-                        this.owner.aslk.acwo(this.owner.aslk, new getMisMasterDetailsCompletedEventArgs(new object[] {
+                    if ((this.owner.aslk.getMisMasterDetailsCompleted != null)) {
+                        this.owner.aslk.getMisMasterDetailsCompleted(this.owner.aslk, new getMisMasterDetailsCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -354,8 +354,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.aslo.acwp != null)) {
-                        this.owner.aslo.acwp(this.owner.aslo, new GetLayoutGridCompletedEventArgs(new object[] {
+                    if ((this.owner.aslo.GetLayoutGridCompleted != null)) {
+                        this.owner.aslo.GetLayoutGridCompleted(this.owner.aslo, new GetLayoutGridCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -410,8 +410,8 @@ namespace FenraTo.MISReportProxy {
                 public byte[] mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asls.acwq != null)) {
-                        this.owner.asls.acwq(this.owner.asls, new GetLayoutStreamGridCompletedEventArgs(new object[] {
+                    if ((this.owner.asls.GetLayoutStreamGridCompleted != null)) {
+                        this.owner.asls.GetLayoutStreamGridCompleted(this.owner.asls, new GetLayoutStreamGridCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -461,8 +461,8 @@ namespace FenraTo.MISReportProxy {
                 public string mResult;
                 
                 public void Raise() {
-                    if ((this.owner.aslw.acwr != null)) {
-                        this.owner.aslw.acwr(this.owner.aslw, new SaveLayoutGridCompletedEventArgs(new object[] {
+                    if ((this.owner.aslw.SaveLayoutGridCompleted != null)) {
+                        this.owner.aslw.SaveLayoutGridCompleted(this.owner.aslw, new SaveLayoutGridCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -510,8 +510,8 @@ namespace FenraTo.MISReportProxy {
                 public string mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asma.acws != null)) {
-                        this.owner.asma.acws(this.owner.asma, new DeleteLayoutGridCompletedEventArgs(new object[] {
+                    if ((this.owner.asma.DeleteLayoutGridCompleted != null)) {
+                        this.owner.asma.DeleteLayoutGridCompleted(this.owner.asma, new DeleteLayoutGridCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -571,8 +571,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asme.acwt != null)) {
-                        this.owner.asme.acwt(this.owner.asme, new CTCLTerminalBrokCompletedEventArgs(new object[] {
+                    if ((this.owner.asme.CTCLTerminalBrokCompleted != null)) {
+                        this.owner.asme.CTCLTerminalBrokCompleted(this.owner.asme, new CTCLTerminalBrokCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -624,8 +624,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asmi.acwu != null)) {
-                        this.owner.asmi.acwu(this.owner.asmi, new getCTCLMasterDetailsCompletedEventArgs(new object[] {
+                    if ((this.owner.asmi.getCTCLMasterDetailsCompleted != null)) {
+                        this.owner.asmi.getCTCLMasterDetailsCompleted(this.owner.asmi, new getCTCLMasterDetailsCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -683,8 +683,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asmm.acwv != null)) {
-                        this.owner.asmm.acwv(this.owner.asmm, new FamilycrossmonthCompletedEventArgs(new object[] {
+                    if ((this.owner.asmm.FamilycrossmonthCompleted != null)) {
+                        this.owner.asmm.FamilycrossmonthCompleted(this.owner.asmm, new FamilycrossmonthCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -736,8 +736,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asmq.acww != null)) {
-                        this.owner.asmq.acww(this.owner.asmq, new DalvezoInterfaceCompletedEventArgs(new object[] {
+                    if ((this.owner.asmq.DalvezoInterfaceCompleted != null)) {
+                        this.owner.asmq.DalvezoInterfaceCompleted(this.owner.asmq, new DalvezoInterfaceCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -793,8 +793,8 @@ namespace FenraTo.MISReportProxy {
                 public string mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asmu.acwx != null)) {
-                        this.owner.asmu.acwx(this.owner.asmu, new ExportDalvezoInterfaceCompletedEventArgs(new object[] {
+                    if ((this.owner.asmu.ExportDalvezoInterfaceCompleted != null)) {
+                        this.owner.asmu.ExportDalvezoInterfaceCompleted(this.owner.asmu, new ExportDalvezoInterfaceCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -840,8 +840,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asmy.acwy != null)) {
-                        this.owner.asmy.acwy(this.owner.asmy, new getDataCategoryCompletedEventArgs(new object[] {
+                    if ((this.owner.asmy.getDataCategoryCompleted != null)) {
+                        this.owner.asmy.getDataCategoryCompleted(this.owner.asmy, new getDataCategoryCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -891,8 +891,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asnc.acwz != null)) {
-                        this.owner.asnc.acwz(this.owner.asnc, new DownloadZipCompletedEventArgs(new object[] {
+                    if ((this.owner.asnc.DownloadZipCompleted != null)) {
+                        this.owner.asnc.DownloadZipCompleted(this.owner.asnc, new DownloadZipCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -962,8 +962,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asng.acxa != null)) {
-                        this.owner.asng.acxa(this.owner.asng, new FambreakupbrokmthCompletedEventArgs(new object[] {
+                    if ((this.owner.asng.FambreakupbrokmthCompleted != null)) {
+                        this.owner.asng.FambreakupbrokmthCompleted(this.owner.asng, new FambreakupbrokmthCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -1021,8 +1021,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asnk.acxb != null)) {
-                        this.owner.asnk.acxb(this.owner.asnk, new IntrobrokmthCompletedEventArgs(new object[] {
+                    if ((this.owner.asnk.IntrobrokmthCompleted != null)) {
+                        this.owner.asnk.IntrobrokmthCompleted(this.owner.asnk, new IntrobrokmthCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -1092,8 +1092,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if ((this.owner.asno.acxc != null)) {
-                        this.owner.asno.acxc(this.owner.asno, new IntrobrokcompmthCompletedEventArgs(new object[] {
+                    if ((this.owner.asno.IntrobrokcompmthCompleted != null)) {
+                        this.owner.asno.IntrobrokcompmthCompleted(this.owner.asno, new IntrobrokcompmthCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -1153,8 +1153,8 @@ namespace FenraTo.MISReportProxy {
                 public void Raise() {
                     // This raises only if subscribed, and always on the UI thread, because Raise
                     // is reached only through the dispatcher.
-                    if ((this.owner.asns.acxd != null)) {
-                        this.owner.asns.acxd(this.owner.asns, new IntrocrossmonthCompletedEventArgs(new object[] {
+                    if ((this.owner.asns.IntrocrossmonthCompleted != null)) {
+                        this.owner.asns.IntrocrossmonthCompleted(this.owner.asns, new IntrocrossmonthCompletedEventArgs(new object[] {
                                     this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }

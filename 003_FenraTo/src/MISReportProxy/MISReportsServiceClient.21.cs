@@ -51,7 +51,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new bllLDClassLibrary(CurrentUserObj).getAdvanceSelection();
+                        Result = new BLL.bllLDClassLibrary(CurrentUserObj).getAdvanceSelection();
 
                     }
                     else
@@ -81,7 +81,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new BLLGetTurnOver(CurrentUserObj).GetTurnover(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tcFirmFilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchFilter, tcDbfalias, tcTransactiontype, OptType, tcSorting, tcProductFilter, tnEntireProduct, tnIncludeotherincome, tnTopXnumber, tnMethodtype, tcClientCode);
+                        Result = new BLL.BLLGetTurnOver(CurrentUserObj).GetTurnover(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, tcFirmFilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchFilter, tcDbfalias, tcTransactiontype, OptType, tcSorting, tcProductFilter, tnEntireProduct, tnIncludeotherincome, tnTopXnumber, tnMethodtype, tcClientCode);
                     }
                     else
                     {
@@ -110,7 +110,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new BLLGetTurnOver(CurrentUserObj).getTurnOverDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, p_XmlFileName, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, tcFirmFilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchFilter, OptType, tnReportOutput, tcProductFilter, tnEntireProduct, tnIncludeotherincome, tnTopXnumber, tnMethodtype);
+                        Result = new BLL.BLLGetTurnOver(CurrentUserObj).getTurnOverDosFile(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tnSebiturnover, tnAdjustrefund, p_XmlFileName, ctxtFileName, tnCopies, lnOption, gcTelnoFen, gcSetupDate, gcSetupTime, tcFirmFilter, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchFilter, OptType, tnReportOutput, tcProductFilter, tnEntireProduct, tnIncludeotherincome, tnTopXnumber, tnMethodtype);
                     }
                     else
                     {
@@ -138,7 +138,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new BLLDelChk(CurrentUserObj).DosDelChkFileCreation(cZipFileName, calledFor, tnCopies, CompName, tcOutputFilename, tcTransactionDate);
+                        Result = new BLL.BLLDelChk(CurrentUserObj).DosDelChkFileCreation(cZipFileName, calledFor, tnCopies, CompName, tcOutputFilename, tcTransactionDate);
                     }
                     else
                     {
@@ -167,7 +167,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new BLLDelChk(CurrentUserObj).getDeliverybrokeragecheck(tcSettlementfilter);
+                        Result = new BLL.BLLDelChk(CurrentUserObj).getDeliverybrokeragecheck(tcSettlementfilter);
                     }
                     else
                     {
@@ -196,7 +196,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new bllDuplicateID(CurrentUserObj).GetBranch(lcOption);
+                        Result = new BLL.bllDuplicateID(CurrentUserObj).GetBranch(lcOption);
                     }
                     else
                     {
@@ -225,7 +225,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new bllDuplicateID(CurrentUserObj).GetDuplicateIDDosFile( lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, tnAngleselection, tnDatasessionid, tcBackend,tcDbfalias, tcMainstring,tcSubstring,p_xmlfile,lctxtfilename,tncopies,lctelnofen,p_OutputType);
+                        Result = new BLL.bllDuplicateID(CurrentUserObj).GetDuplicateIDDosFile( lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, tnAngleselection, tnDatasessionid, tcBackend,tcDbfalias, tcMainstring,tcSubstring,p_xmlfile,lctxtfilename,tncopies,lctelnofen,p_OutputType);
                     }
                     else
                     {
@@ -254,7 +254,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new bllDuplicateID(CurrentUserObj).GetDuplicateID( lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, tnAngleselection, p_OutputType);
+                        Result = new BLL.bllDuplicateID(CurrentUserObj).GetDuplicateID( lnEntireBranch, lcBranchcode, lnEntireFamily, lcFamily, tnAngleselection, p_OutputType);
                     }
                     else
                     {
@@ -283,7 +283,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new BLLUsedUnusedCheque(CurrentUserObj).getusedunusedchequedetails();
+                        Result = new BLL.BLLUsedUnusedCheque(CurrentUserObj).getusedunusedchequedetails();
                     }
                     else
                     {
@@ -312,7 +312,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new BLLUsedUnusedCheque(CurrentUserObj).getusedunusedDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen);
+                        Result = new BLL.BLLUsedUnusedCheque(CurrentUserObj).getusedunusedDosFile(ctxtFilename, p_OutputType, tnCopies, telnoFen);
                     }
                     else
                     {
@@ -370,7 +370,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new bllDebtCredtAgeing(CurrentUserObj).getMasterDetails(Option);
+                        Result = new BLL.bllDebtCredtAgeing(CurrentUserObj).getMasterDetails(Option);
                     }
                     else
                     {
@@ -401,7 +401,7 @@ namespace FenraTo.MISReportProxy {
                     string tcSebiageingdate = string.Empty;
                     if (TwoTier)
                     {
-                        Result = new bllDebtCredtAgeing(CurrentUserObj).getDebtCredtAnalysis(tnDatasessionid, tdTransactiondate, tcDatacriteria, tnTotaldays1, tnTotaldays2, tnTotaldays3, tcDbfalias, tnAngleselection, tnAmount, tcBackend, tnIgnorefirmnumber, tcMainstring, tcSubstring, tnTotaldays4, tnTotaldays5, tnTotaldays6, tnTotaldays7, tnTotaldays8, tnTotaldays9, tnTotaldays10, tnTotaldays11, tnTotaldays12, tdMarketDate, tdPoadate, tnAgeingasperLD, tcFirmfilter, tcActiveClients, ref p_Error, ref lcXmlFileName, ref RoleButtonArrey, ref tcSebiageingdate, tcColumnHeader, tnIncludepreviousyear);
+                        Result = new BLL.bllDebtCredtAgeing(CurrentUserObj).getDebtCredtAnalysis(tnDatasessionid, tdTransactiondate, tcDatacriteria, tnTotaldays1, tnTotaldays2, tnTotaldays3, tcDbfalias, tnAngleselection, tnAmount, tcBackend, tnIgnorefirmnumber, tcMainstring, tcSubstring, tnTotaldays4, tnTotaldays5, tnTotaldays6, tnTotaldays7, tnTotaldays8, tnTotaldays9, tnTotaldays10, tnTotaldays11, tnTotaldays12, tdMarketDate, tdPoadate, tnAgeingasperLD, tcFirmfilter, tcActiveClients, ref p_Error, ref lcXmlFileName, ref RoleButtonArrey, ref tcSebiageingdate, tcColumnHeader, tnIncludepreviousyear);
                         RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
                     }
                     else
@@ -431,7 +431,7 @@ namespace FenraTo.MISReportProxy {
                     string Result = null;
                     if (TwoTier)
                     {
-                        Result = new bllDebtCredtAgeing(CurrentUserObj).DebtCrdtSave(p_Str, ref p_Error);
+                        Result = new BLL.bllDebtCredtAgeing(CurrentUserObj).DebtCrdtSave(p_Str, ref p_Error);
                     }
                     else
                     {
@@ -488,7 +488,7 @@ namespace FenraTo.MISReportProxy {
                     Model.clsZipFile Result = null;
                     if (TwoTier)
                     {
-                        Result = new bllAuditDailyHit(CurrentUserObj).SoftwareType();
+                        Result = new BLL.bllAuditDailyHit(CurrentUserObj).SoftwareType();
                     }
                     else
                     {

@@ -4,8 +4,8 @@ namespace FenraTo.MISReportProxy {
         private sealed partial class fai {
             internal sealed partial class faj {
                 public void atjr() {
-                    if ((this.atjq.atjo.adcp != null)) {
-                        this.atjq.atjo.adcp(this.atjq.atjo, new ExportInspBookofAccountsCompletedEventArgs(new object[] {
+                    if ((this.atjq.atjo.ExportInspBookofAccountsCompleted != null)) {
+                        this.atjq.atjo.ExportInspBookofAccountsCompleted(this.atjq.atjo, new ExportInspBookofAccountsCompletedEventArgs(new object[] {
                                         this.mResult,
                                         this.tcBookAcfile,
                                         this.vFileDetail}, this._Exception, false, this.atjq.userState));
@@ -52,8 +52,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
 
                 public void RaiseCompleted() {
-                    if ((this.owner.atjs.adcq != null)) {
-                        this.owner.atjs.adcq(this.owner.atjs, new GetRMClientDetailsCompletedEventArgs(new object[] {
+                    if ((this.owner.atjs.GetRMClientDetailsCompleted != null)) {
+                        this.owner.atjs.GetRMClientDetailsCompleted(this.owner.atjs, new GetRMClientDetailsCompletedEventArgs(new object[] {
                                         this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }
@@ -96,8 +96,8 @@ namespace FenraTo.MISReportProxy {
                 public Model.clsZipFile mResult;
 
                 public void RaiseCompleted() {
-                    if ((this.owner.atjw.adcr != null)) {
-                        this.owner.atjw.adcr(this.owner.atjw, new getDormantSuspensionDetailCompletedEventArgs(new object[] {
+                    if ((this.owner.atjw.getDormantSuspensionDetailCompleted != null)) {
+                        this.owner.atjw.getDormantSuspensionDetailCompleted(this.owner.atjw, new getDormantSuspensionDetailCompletedEventArgs(new object[] {
                                         this.mResult}, this._Exception, false, this.owner.userState));
                     }
                 }

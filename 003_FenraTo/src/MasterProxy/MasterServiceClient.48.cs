@@ -56,7 +56,7 @@ namespace FenraTo.MasterProxy {
                                         }
                                         else
                                         {
-                                        MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                        MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                         // A new client is created on every call and is not reused
                                         // between calls.
                                         mResult = l_Service.SetSetupParameters(CBackupDrive, CRunDate, CRunTime, CHelpOn, CCity, CJurisdiction, CContractBillHeader, CTradeTimePrint, DFinancialStartDate, DFinancialEndDate, CPrt80132, DLDStartDate, DLDEndDate, CDosPrintout, CFaYear, CPangir, CLastPage, CFinStatement1, CFinStatement2, CFinStatement3, CFinStatement4, CFinStatement5, CSpecial, CASPEmail, CNewVersion, CFinStatement6, CFinStatement7, CFinStatement8, CDMarkSame, CRoundOffNetAmount, CTurnOverBrokJV, CExcludeAuction, CContractGenerationAttend, CHDFCepay, CIgnoreProDR, CMarginAcrossCompanies, CHyperThreadedMode, CWebsite, CAllowSpecialJV, CPoaStockAcrossCompanies, CPartnerShipFirm, CLDCdslBackOffice, CLDNsdlBackOffice, CBillAbove10000, CDemStatement1, CDemStatement2, CDemStatement3, CDemStatement4,CProductSeperateBrokerage, NNbfcNetWorth,NNbfcClientLimit,NNbfcMinimumBalance, NNbfcBreakupValue,CNFDStartTime,CNFDEndTime,DGlobalStartDate,DGlobalEndDate,CAsianSegmentAccount,CChangeMasterAcctPosting,CMaintainScripwiseCharges,CEmailId,CInstitutionBrokerCode,CSTPPathForFT,CSTPPathForNsdl,CStpPathForNseIT, CCountryNname,NAllowMultiLogin,NAllowSingleSession,NAllowSingleSignOn,NSMSProvider, CAsianFOSegmentAccount,CAsianCurSegmentAccount,CKraCompanyCode,CMarStatement1,CMarStatement2,CMarStatement3,CMarStatement4,CMarStatement5,COmgeoBrokerAcronym,CSTPPathForDerFT,CSTPPathForDerNsdl,CSTPPathForDerNseIT,CSTPPathForOmgeoCash,CSTPPathForOmgeoDer,COmgeoMachineID,CNsdlKRACompanyCode,CDotExKRACompanyCode,CPathForCams,Description,Ccinnumber,CDelRequestEndTime,CChequePath,CNeftPath,CTransferPath,cFicode,cRegioncode,cBranchcode,cIpvorgcode,cEmpCode,NSEBIMTFNETWORTH,naspuniqueid,CIGNOREPANVERIFICATION,strPledgeRequestTime,strPledgeReqendTime,NALTERNETSMSPROVIDER,DITRSTARTCASHDATE,DITRENDCASHDATE,DITRSTARTFODATE,DITRENDFODATE,DITRCASHMARKETDATE,DITRFOMARKETDATE,strUccregdcutoffTime,CLDCCMBACKOFFICE);
@@ -157,7 +157,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     // The service contract puts the out parameters first, ahead of
                                     // the inputs, while the business-layer method puts them after.
                                     // Keep each call's argument order matched to its own
@@ -212,7 +212,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     mResult = l_Service.SearchBankPledgeMaster(lcSearchstring, lcSubString);
                                     }
                                     }
@@ -263,7 +263,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     mResult = l_Service.BankPledgeUpdateDelete(tcOptionType, tcPledgeCode, tcPledgeName, tnFunding, tcAgreementNo, tdClosureDt, tcDpCode, tcDpId, tnPreference, tnExchange);
                                     }
                                     }
@@ -314,7 +314,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     mResult = l_Service.getBankPledgeScrip(tcPledgeeCode, tnExchPledge);
                                     }
                                     }
@@ -364,7 +364,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     mResult = l_Service.BankPledgeScripSave(tcXmlFile, tcPledgeeCode, tcPledgeeName, tnExchPledge);
                                     }
                                     }
@@ -433,7 +433,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     // The remote branch assigns the RoleButton field directly
                                     // through an out argument.
                                     mResult = l_Service.GetBeneficiaryMaster(out vCount, out RoleButton, vRecordnumber, AllRecords, SearchRecord, lcBendpid, lcBendpcode, tcOptionType);
@@ -485,7 +485,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     mResult = l_Service.BeneficiaryMasterDetails();
                                     }
                                     }
@@ -536,7 +536,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     mResult = l_Service.GetBeneficiaryDetails(vBeneficiaryMasterParam, UserAction);
                                     }
                                     }
@@ -583,7 +583,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     mResult = l_Service.SearchBeneficiaryMaster(lcSearchstring, lcSubString);
                                     }
                                     }
@@ -646,7 +646,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     mResult = l_Service.getCTCLterminalDetails(out RoleButton);
                                     }
                                     }
@@ -697,7 +697,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     mResult = l_Service.ExProcCTCLterminal(vGetProcCTCLtermParam, UserAction);
                                     }
                                     }
@@ -762,7 +762,7 @@ namespace FenraTo.MasterProxy {
                                     }
                                     else
                                     {
-                                    MasterClient l_Service = ServiceFactory.CreateMasterClient();
+                                    MasterServiceClient l_Service = ServiceFactory.CreateMasterClient();
                                     // Here too the out parameter comes first in the service
                                     // signature and last in the business-layer one.
                                     mResult = l_Service.GetDosCTCLTerminal(out p_OutputType, tcfilename, tncopies, tnFileType, tcFirmname);

@@ -72,11 +72,11 @@ namespace FenraTo.MasterProxy {
                 /// false, because this path has no cancellation.
                 /// </summary>
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqdp.acho != null)) {
+                    if ((this.Owner.aqdp.GetCashCompanyMasterViewCompleted != null)) {
                         // The array order (result, count, search record number) is the order the
                         // event arguments class reads by index. Reordering it here would hand the
                         // handler mismatched values.
-                        this.Owner.aqdp.acho(this.Owner.aqdp, new FenraTo.MasterProxy.GetCashCompanyMasterViewCompletedEventArgs(new object[] {
+                        this.Owner.aqdp.GetCashCompanyMasterViewCompleted(this.Owner.aqdp, new FenraTo.MasterProxy.GetCashCompanyMasterViewCompletedEventArgs(new object[] {
                                             this.mResult,
                                             this.vCount,
                                             this.SearchRecNo}, this._Exception, false, this.Owner.userState));
@@ -150,8 +150,8 @@ namespace FenraTo.MasterProxy {
                 /// the handler sees.
                 /// </summary>
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqdt.achp != null)) {
-                        this.Owner.aqdt.achp(this.Owner.aqdt, new FenraTo.MasterProxy.GetCashCompanyMasterDetailsCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqdt.GetCashCompanyMasterDetailsCompleted != null)) {
+                        this.Owner.aqdt.GetCashCompanyMasterDetailsCompleted(this.Owner.aqdt, new FenraTo.MasterProxy.GetCashCompanyMasterDetailsCompletedEventArgs(new object[] {
                                             this.mResult,
                                             this.Owner.aqdt.RoleButton}, this._Exception, false, this.Owner.userState));
                     }
@@ -240,8 +240,8 @@ namespace FenraTo.MasterProxy {
                 /// GetDosCashCompanyMasterCompletedEventArgs.
                 /// </summary>
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqdx.achq != null)) {
-                        this.Owner.aqdx.achq(this.Owner.aqdx, new FenraTo.MasterProxy.GetDosCashCompanyMasterCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqdx.GetDosCashCompanyMasterCompleted != null)) {
+                        this.Owner.aqdx.GetDosCashCompanyMasterCompleted(this.Owner.aqdx, new FenraTo.MasterProxy.GetDosCashCompanyMasterCompletedEventArgs(new object[] {
                                             this.mResult,
                                             this.p_OutputType}, this._Exception, false, this.Owner.userState));
                     }
@@ -303,8 +303,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqeb.achr != null)) {
-                        this.Owner.aqeb.achr(this.Owner.aqeb, new FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqeb.SearchCashCompanyMasterCompleted != null)) {
+                        this.Owner.aqeb.SearchCashCompanyMasterCompleted(this.Owner.aqeb, new FenraTo.MasterProxy.SearchCashCompanyMasterCompletedEventArgs(new object[] {
                                             this.mResult}, this._Exception, false, this.Owner.userState));
                     }
                 }
@@ -369,8 +369,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqef.achs != null)) {
-                        this.Owner.aqef.achs(this.Owner.aqef, new FenraTo.MasterProxy.GetCashCompanyMasterUpdateCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqef.GetCashCompanyMasterUpdateCompleted != null)) {
+                        this.Owner.aqef.GetCashCompanyMasterUpdateCompleted(this.Owner.aqef, new FenraTo.MasterProxy.GetCashCompanyMasterUpdateCompletedEventArgs(new object[] {
                                             this.mResult}, this._Exception, false, this.Owner.userState));
                     }
                 }
@@ -462,8 +462,8 @@ namespace FenraTo.MasterProxy {
                 /// match GetNormalBrokerageViewCompletedEventArgs.
                 /// </summary>
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqej.acht != null)) {
-                        this.Owner.aqej.acht(this.Owner.aqej, new FenraTo.MasterProxy.GetNormalBrokerageViewCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqej.GetNormalBrokerageViewCompleted != null)) {
+                        this.Owner.aqej.GetNormalBrokerageViewCompleted(this.Owner.aqej, new FenraTo.MasterProxy.GetNormalBrokerageViewCompletedEventArgs(new object[] {
                                             this.mResult,
                                             this.vCount,
                                             this.vMaxBrok,
@@ -529,8 +529,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqen.achu != null)) {
-                        this.Owner.aqen.achu(this.Owner.aqen, new FenraTo.MasterProxy.GetNormalBrokerageUpdateCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqen.GetNormalBrokerageUpdateCompleted != null)) {
+                        this.Owner.aqen.GetNormalBrokerageUpdateCompleted(this.Owner.aqen, new FenraTo.MasterProxy.GetNormalBrokerageUpdateCompletedEventArgs(new object[] {
                                             this.mResult}, this._Exception, false, this.Owner.userState));
                     }
                 }
@@ -602,8 +602,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqer.achv != null)) {
-                        this.Owner.aqer.achv(this.Owner.aqer, new FenraTo.MasterProxy.GetNormalBrokerageBrowseCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqer.GetNormalBrokerageBrowseCompleted != null)) {
+                        this.Owner.aqer.GetNormalBrokerageBrowseCompleted(this.Owner.aqer, new FenraTo.MasterProxy.GetNormalBrokerageBrowseCompletedEventArgs(new object[] {
                                             this.mResult}, this._Exception, false, this.Owner.userState));
                     }
                 }
@@ -678,8 +678,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqev.achw != null)) {
-                        this.Owner.aqev.achw(this.Owner.aqev, new FenraTo.MasterProxy.GetDosNormalBrokerageCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqev.GetDosNormalBrokerageCompleted != null)) {
+                        this.Owner.aqev.GetDosNormalBrokerageCompleted(this.Owner.aqev, new FenraTo.MasterProxy.GetDosNormalBrokerageCompletedEventArgs(new object[] {
                                             this.mResult,
                                             this.p_OutputType}, this._Exception, false, this.Owner.userState));
                     }
@@ -710,8 +710,8 @@ namespace FenraTo.MasterProxy {
             /// the normal brokerage print call.
             /// </summary>
             public void aqfa() {
-                if ((this.aqez.achw != null)) {
-                    this.aqez.achw(this.aqez, new FenraTo.MasterProxy.GetDosNormalBrokerageCompletedEventArgs(new object[] {
+                if ((this.aqez.GetDosNormalBrokerageCompleted != null)) {
+                    this.aqez.GetDosNormalBrokerageCompleted(this.aqez, new FenraTo.MasterProxy.GetDosNormalBrokerageCompletedEventArgs(new object[] {
                                         this.mResult,
                                         this.p_OutputType}, this.aqez._Exception, false, this.userState));
                 }
@@ -795,8 +795,8 @@ namespace FenraTo.MasterProxy {
                 /// GetDeliveryBrokerageViewCompletedEventArgs.
                 /// </summary>
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqfb.achx != null)) {
-                        this.Owner.aqfb.achx(this.Owner.aqfb, new FenraTo.MasterProxy.GetDeliveryBrokerageViewCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqfb.GetDeliveryBrokerageViewCompleted != null)) {
+                        this.Owner.aqfb.GetDeliveryBrokerageViewCompleted(this.Owner.aqfb, new FenraTo.MasterProxy.GetDeliveryBrokerageViewCompletedEventArgs(new object[] {
                                             this.mResult,
                                             this.vCount,
                                             this.vMaxBrok,
@@ -868,8 +868,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqff.achy != null)) {
-                        this.Owner.aqff.achy(this.Owner.aqff, new FenraTo.MasterProxy.GetDeliveryBrokerageBrowseCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqff.GetDeliveryBrokerageBrowseCompleted != null)) {
+                        this.Owner.aqff.GetDeliveryBrokerageBrowseCompleted(this.Owner.aqff, new FenraTo.MasterProxy.GetDeliveryBrokerageBrowseCompletedEventArgs(new object[] {
                                             this.mResult}, this._Exception, false, this.Owner.userState));
                     }
                 }
@@ -931,8 +931,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqfj.achz != null)) {
-                        this.Owner.aqfj.achz(this.Owner.aqfj, new FenraTo.MasterProxy.GetDeliveryBrokerageUpdateCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqfj.GetDeliveryBrokerageUpdateCompleted != null)) {
+                        this.Owner.aqfj.GetDeliveryBrokerageUpdateCompleted(this.Owner.aqfj, new FenraTo.MasterProxy.GetDeliveryBrokerageUpdateCompletedEventArgs(new object[] {
                                             this.mResult}, this._Exception, false, this.Owner.userState));
                     }
                 }
@@ -1005,8 +1005,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqfn.acia != null)) {
-                        this.Owner.aqfn.acia(this.Owner.aqfn, new FenraTo.MasterProxy.GetDosDeliveryBrokerageCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqfn.GetDosDeliveryBrokerageCompleted != null)) {
+                        this.Owner.aqfn.GetDosDeliveryBrokerageCompleted(this.Owner.aqfn, new FenraTo.MasterProxy.GetDosDeliveryBrokerageCompletedEventArgs(new object[] {
                                             this.mResult,
                                             this.p_OutputType}, this._Exception, false, this.Owner.userState));
                     }
@@ -1087,8 +1087,8 @@ namespace FenraTo.MasterProxy {
                 /// GetTerminalBrokerageViewCompletedEventArgs.
                 /// </summary>
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqfr.acib != null)) {
-                        this.Owner.aqfr.acib(this.Owner.aqfr, new FenraTo.MasterProxy.GetTerminalBrokerageViewCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqfr.GetTerminalBrokerageViewCompleted != null)) {
+                        this.Owner.aqfr.GetTerminalBrokerageViewCompleted(this.Owner.aqfr, new FenraTo.MasterProxy.GetTerminalBrokerageViewCompletedEventArgs(new object[] {
                                             this.mResult,
                                             this.vCount,
                                             this.Owner.aqfr.RoleButton}, this._Exception, false, this.Owner.userState));
@@ -1155,8 +1155,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqfv.acic != null)) {
-                        this.Owner.aqfv.acic(this.Owner.aqfv, new FenraTo.MasterProxy.GetTerminalBrokerageBrowseCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqfv.GetTerminalBrokerageBrowseCompleted != null)) {
+                        this.Owner.aqfv.GetTerminalBrokerageBrowseCompleted(this.Owner.aqfv, new FenraTo.MasterProxy.GetTerminalBrokerageBrowseCompletedEventArgs(new object[] {
                                             this.mResult}, this._Exception, false, this.Owner.userState));
                     }
                 }
@@ -1217,8 +1217,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqfz.acid != null)) {
-                        this.Owner.aqfz.acid(this.Owner.aqfz, new FenraTo.MasterProxy.GetTerminalBrokerageUpdateCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqfz.GetTerminalBrokerageUpdateCompleted != null)) {
+                        this.Owner.aqfz.GetTerminalBrokerageUpdateCompleted(this.Owner.aqfz, new FenraTo.MasterProxy.GetTerminalBrokerageUpdateCompletedEventArgs(new object[] {
                                             this.mResult}, this._Exception, false, this.Owner.userState));
                     }
                 }
@@ -1291,8 +1291,8 @@ namespace FenraTo.MasterProxy {
                 }
                 
                 public void RaiseCompleted() {
-                    if ((this.Owner.aqgd.acie != null)) {
-                        this.Owner.aqgd.acie(this.Owner.aqgd, new FenraTo.MasterProxy.GetDosTerminalBrokerageCompletedEventArgs(new object[] {
+                    if ((this.Owner.aqgd.GetDosTerminalBrokerageCompleted != null)) {
+                        this.Owner.aqgd.GetDosTerminalBrokerageCompleted(this.Owner.aqgd, new FenraTo.MasterProxy.GetDosTerminalBrokerageCompletedEventArgs(new object[] {
                                             this.mResult,
                                             this.p_OutputType}, this._Exception, false, this.Owner.userState));
                     }

@@ -23,7 +23,7 @@ namespace FenraTo.MasterProxy {
                         // The local and remote paths must be given the same argument list in the
                         // same order. The business layer and the service operation are expected to
                         // return the same result shape, List<clsZipFile>.
-                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).GetMarginDetails(fileName, tcPeriodicity, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tnignoreswprovider);
+                        _MarginDetails = new BLL.BLLGlobalSettings(this.CurrentUserObj).GetMarginDetails(fileName, tcPeriodicity, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tnignoreswprovider);
                     }
                     else {
                         // A new client comes from ServiceFactory on every call. This proxy is not
@@ -63,7 +63,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).InsertMarginDetails(fileName, tcOptionName);
+                        _MarginDetails = new BLL.BLLGlobalSettings(this.CurrentUserObj).InsertMarginDetails(fileName, tcOptionName);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -91,7 +91,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).GetPeriodicity(ctclSoftwareProvider);
+                        _MarginDetails = new BLL.BLLGlobalSettings(this.CurrentUserObj).GetPeriodicity(ctclSoftwareProvider);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -120,7 +120,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _MarginDetails = new BLLGlobalSettings(this.CurrentUserObj).QuickSave(fileName);
+                        _MarginDetails = new BLL.BLLGlobalSettings(this.CurrentUserObj).QuickSave(fileName);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -148,7 +148,7 @@ namespace FenraTo.MasterProxy {
                         // reference, and the next line copies it into RoleButton. The two lines
                         // must stay in this order so that RoleButton reflects the array this call
                         // just produced.
-                        _RegionalDetails = new bllRegionalMaster(this.CurrentUserObj).getRegionalDetails(ref this.RoleButtonArrey);
+                        _RegionalDetails = new BLL.bllRegionalMaster(this.CurrentUserObj).getRegionalDetails(ref this.RoleButtonArrey);
                         // A fresh list is built on every call, so a list handed to an earlier
                         // completion handler is not changed by this assignment. If RoleButtonArrey
                         // comes back null, the List constructor throws, and the exception is
@@ -187,7 +187,7 @@ namespace FenraTo.MasterProxy {
                         // RoleButtonArrey and RoleButton are instance fields. Overlapping zonal
                         // and regional calls write to the same two fields, so whichever finishes
                         // last decides what both callbacks read.
-                        _ZonalCode = new bllRegionalMaster(this.CurrentUserObj).getZonalCode(ref this.RoleButtonArrey);
+                        _ZonalCode = new BLL.bllRegionalMaster(this.CurrentUserObj).getZonalCode(ref this.RoleButtonArrey);
                         this.RoleButton = new List<string>(this.RoleButtonArrey);
                     }
                     else {
@@ -219,7 +219,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _RegionalMaster = new bllRegionalMaster(this.CurrentUserObj).ExProcRegionalMast(vGetProcRegionalParam, UserAction);
+                        _RegionalMaster = new BLL.bllRegionalMaster(this.CurrentUserObj).ExProcRegionalMast(vGetProcRegionalParam, UserAction);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -247,7 +247,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _wmsdetails = new bllWMSDetails(this.CurrentUserObj).get2or3dpdetails(Clientcode, Optiion);
+                        _wmsdetails = new BLL.bllWMSDetails(this.CurrentUserObj).get2or3dpdetails(Clientcode, Optiion);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -275,7 +275,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _WMSUpdate = new bllWMSDetails(this.CurrentUserObj).WMSUpdateData(FileName, Optiion);
+                        _WMSUpdate = new BLL.bllWMSDetails(this.CurrentUserObj).WMSUpdateData(FileName, Optiion);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -303,7 +303,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _WMSClientlisttable = new bllWMSDetails(this.CurrentUserObj).getClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
+                        _WMSClientlisttable = new BLL.bllWMSDetails(this.CurrentUserObj).getClientlisttable(tnAngleselection, tnDatasessionid, tcDbfalias, tcOrdercriteria, tcMainstring, tcSubstring, tcBackend);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -331,7 +331,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _ClientView = new BLLDalvezoCMView(this.CurrentUserObj).getClientView();
+                        _ClientView = new BLL.BLLDalvezoCMView(this.CurrentUserObj).getClientView();
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -359,7 +359,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _ClientView = new BLLDalvezoCMView(this.CurrentUserObj).getClientDetailView(client);
+                        _ClientView = new BLL.BLLDalvezoCMView(this.CurrentUserObj).getClientDetailView(client);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -388,7 +388,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _FeFilter = new BLLFrontEndPreference(this.CurrentUserObj).getPreferenceData(fileName, oFEFilter, applyForAllClient);
+                        _FeFilter = new BLL.BLLFrontEndPreference(this.CurrentUserObj).getPreferenceData(fileName, oFEFilter, applyForAllClient);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -416,7 +416,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _PreferenceDetails = new BLLFrontEndPreference(this.CurrentUserObj).InsertPreferenceDetails(fileName);
+                        _PreferenceDetails = new BLL.BLLFrontEndPreference(this.CurrentUserObj).InsertPreferenceDetails(fileName);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -444,7 +444,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _InstrumentData = new BLLFrontEndPreference(this.CurrentUserObj).getInstrumentData();
+                        _InstrumentData = new BLL.BLLFrontEndPreference(this.CurrentUserObj).getInstrumentData();
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -472,7 +472,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _FFRenbevex = new bllRenbevexFrontendpref(this.CurrentUserObj).getrelifrontendprf(tcPeriodicity, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tnTemplateselection);
+                        _FFRenbevex = new BLL.bllRenbevexFrontendpref(this.CurrentUserObj).getrelifrontendprf(tcPeriodicity, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tnTemplateselection);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -500,7 +500,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _FFRenbevex = new bllRenbevexFrontendpref(this.CurrentUserObj).getExchRule(tnctclsoftware, lcOption);
+                        _FFRenbevex = new BLL.bllRenbevexFrontendpref(this.CurrentUserObj).getExchRule(tnctclsoftware, lcOption);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -529,7 +529,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _Updatefrontndpref = new bllRenbevexFrontendpref(this.CurrentUserObj).UpdateFrontendpre(tcFilename);
+                        _Updatefrontndpref = new BLL.bllRenbevexFrontendpref(this.CurrentUserObj).UpdateFrontendpre(tcFilename);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -558,7 +558,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _Exportedcl = new bllRenbevexFrontendpref(this.CurrentUserObj).GetExportedClforFrontendPref(tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tcComFirmnumber, tcPeriodicityfilter, tcVersionControl, tnTemplateselection);
+                        _Exportedcl = new BLL.bllRenbevexFrontendpref(this.CurrentUserObj).GetExportedClforFrontendPref(tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tnEntireFamily, tcFamilyfilter, tnEntiredealer, tcDealerfilter, tnEntireteam, tcTeamfilter, tnEntireintroducer, tcIntrofilter, tnEntireRelationship, tcRelationfilter, tnEntiresubfamily, tcSubfamilyfilter, tnSoftwareprovider, tcComFirmnumber, tcPeriodicityfilter, tcVersionControl, tnTemplateselection);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();
@@ -587,7 +587,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (this.TwoTier) {
-                        _Scripexbooktype = new bllCompBookTyp(this.CurrentUserObj).getScripexbooktype(tcScripcode);
+                        _Scripexbooktype = new BLL.bllCompBookTyp(this.CurrentUserObj).getScripexbooktype(tcScripcode);
                     }
                     else {
                         var serviceClient = ServiceFactory.CreateMasterClient();

@@ -83,7 +83,7 @@ namespace FenraTo.MasterProxy
                 {
                     // A new business object is built per call with CurrentUserObj, so it picks up
                     // the current user at call time.
-                    BLLStateWiseStamp objTaxMaster = new BLLStateWiseStamp(CurrentUserObj);
+                    BLL.BLLStateWiseStamp objTaxMaster = new BLL.BLLStateWiseStamp(CurrentUserObj);
                     _Result = objTaxMaster.getDisplayJvInvoicenumber(tcState, tcFromDate, tcToDate);
                 }
                 else
@@ -129,7 +129,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    BLLStateWiseStamp objTaxMaster = new BLLStateWiseStamp(CurrentUserObj);
+                    BLL.BLLStateWiseStamp objTaxMaster = new BLL.BLLStateWiseStamp(CurrentUserObj);
                     _Result = objTaxMaster.getGenerateJvInvoicenumber(tcState, tcFromDate, tcToDate);
                 }
                 else
@@ -176,7 +176,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    BLLStateWiseStamp objStateWiseStamp = new BLLStateWiseStamp(CurrentUserObj);
+                    BLL.BLLStateWiseStamp objStateWiseStamp = new BLL.BLLStateWiseStamp(CurrentUserObj);
                     _Result = objStateWiseStamp.InsertUpdateComDet(lstDetails);
                 }
                 else
@@ -219,7 +219,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    BLLStateWiseStamp objStateWiseStamp = new BLLStateWiseStamp(CurrentUserObj);
+                    BLL.BLLStateWiseStamp objStateWiseStamp = new BLL.BLLStateWiseStamp(CurrentUserObj);
                     _Result = objStateWiseStamp.getStateWiseStamp(ExchCode, Clientcode);
                 }
                 else
@@ -263,7 +263,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    BLLStateWiseStamp objStateWiseStamp = new BLLStateWiseStamp(CurrentUserObj);
+                    BLL.BLLStateWiseStamp objStateWiseStamp = new BLL.BLLStateWiseStamp(CurrentUserObj);
                     _Result = objStateWiseStamp.SetStateWiseStamp(lstState, ExchCode, lClientDet);
                 }
                 else
@@ -310,7 +310,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    BLLBranchGrpMaster objBranchGrp = new BLLBranchGrpMaster(CurrentUserObj);
+                    BLL.BLLBranchGrpMaster objBranchGrp = new BLL.BLLBranchGrpMaster(CurrentUserObj);
                     // In two-tier mode the role buttons come back by ref into the shared
                     // RoleButtonArrey member and are then copied into RoleButton. If the array
                     // comes back null, the List constructor throws, and that failure is reported
@@ -368,7 +368,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    BLLBranchGrpMaster objBranchGrp = new BLLBranchGrpMaster(CurrentUserObj);
+                    BLL.BLLBranchGrpMaster objBranchGrp = new BLL.BLLBranchGrpMaster(CurrentUserObj);
                     _Result = objBranchGrp.InsertBrGroup(tcCtclBrCode, tcAdminGrpCode, OptionName, tcAction);
 
                 }
@@ -410,7 +410,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    BLLBranchGrpMaster objBranchGrp = new BLLBranchGrpMaster(CurrentUserObj);
+                    BLL.BLLBranchGrpMaster objBranchGrp = new BLL.BLLBranchGrpMaster(CurrentUserObj);
                     _Result = objBranchGrp.DelBranchGrp(tcCtclBrCode, OptionName);
 
                 }
@@ -451,7 +451,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    BLLCTCLIPMaster objBranchGrp = new BLLCTCLIPMaster(CurrentUserObj);
+                    BLL.BLLCTCLIPMaster objBranchGrp = new BLL.BLLCTCLIPMaster(CurrentUserObj);
                     _Result = objBranchGrp.getCTCLIPMaster(tcOptionName);
 
                 }
@@ -495,7 +495,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    BLLCTCLIPMaster objBranchGrp = new BLLCTCLIPMaster(CurrentUserObj);
+                    BLL.BLLCTCLIPMaster objBranchGrp = new BLL.BLLCTCLIPMaster(CurrentUserObj);
                     _Result = objBranchGrp.SaveCTCLIPMast(tcOptionName, tcAction, tcIpAddr, tcBranchCode);
 
                 }
@@ -536,7 +536,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllCategoryMaster objTaxMaster = new bllCategoryMaster(CurrentUserObj);
+                    BLL.bllCategoryMaster objTaxMaster = new BLL.bllCategoryMaster(CurrentUserObj);
                     _Result = objTaxMaster.InsertUpdateAppPerson(Noptionprovider, Cregionhead, Crmchead, Cceohead, Cstockhead, UserAction);
                 }
                 else
@@ -580,7 +580,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllCategoryMaster objRet = new bllCategoryMaster(CurrentUserObj);
+                    BLL.bllCategoryMaster objRet = new BLL.bllCategoryMaster(CurrentUserObj);
                     _Result = objRet.InsertUpdateChqRetMaster(returncode, statusI, statusII, statusIII, Finalstatus, DefaultStatus, UserAction);
                 }
                 else
@@ -620,7 +620,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllInstrumentMaster objChqBox = new bllInstrumentMaster(CurrentUserObj);
+                    BLL.bllInstrumentMaster objChqBox = new BLL.bllInstrumentMaster(CurrentUserObj);
                     // As with the branch groups, the ref array is copied into RoleButton, and a
                     // null array surfaces as an error through Error.
                     _Result = objChqBox.getChequeBounceBoxMaster(ref RoleButtonArrey);
@@ -668,7 +668,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllInstrumentMaster objChqBox = new bllInstrumentMaster(CurrentUserObj);
+                    BLL.bllInstrumentMaster objChqBox = new BLL.bllInstrumentMaster(CurrentUserObj);
                     _Result = objChqBox.InsertUpdateChqBox(cboxseries, nboxfull, ntotalentriesallowed, UserAction);
                 }
                 else
@@ -714,7 +714,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllPOAIDMaster objSubProduct = new bllPOAIDMaster(CurrentUserObj);
+                    BLL.bllPOAIDMaster objSubProduct = new BLL.bllPOAIDMaster(CurrentUserObj);
                     // The business-layer method here is GetSubProductMaster with a capital G, and
                     // its ref arguments follow the inputs. The remote method puts its out
                     // parameters first.
@@ -766,7 +766,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllPOAIDMaster objSubProduct = new bllPOAIDMaster(CurrentUserObj);
+                    BLL.bllPOAIDMaster objSubProduct = new BLL.bllPOAIDMaster(CurrentUserObj);
                     _Result = objSubProduct.GetSubProductDetails(vSubProductParam, UserAction);
 
                 }
@@ -812,7 +812,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllCompBookTyp objComGroup = new bllCompBookTyp(CurrentUserObj);
+                    BLL.bllCompBookTyp objComGroup = new BLL.bllCompBookTyp(CurrentUserObj);
                     _Result = objComGroup.getCouriermaster(tcOrdercriteria, tcMainstring);
                 }
                 else
@@ -853,7 +853,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllCompBookTyp objComGroup = new bllCompBookTyp(CurrentUserObj);
+                    BLL.bllCompBookTyp objComGroup = new BLL.bllCompBookTyp(CurrentUserObj);
                     _Result = objComGroup.getCourierGridDetails(tcCourierCode, tdCourierdate); ;
                 }
                 else
@@ -895,7 +895,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllCompBookTyp objComGroup = new bllCompBookTyp(CurrentUserObj);
+                    BLL.bllCompBookTyp objComGroup = new BLL.bllCompBookTyp(CurrentUserObj);
                     _Result = objComGroup.InsertUpCorierDispatch(CourierFile);
                 }
                 else
@@ -938,7 +938,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllSpanPickupMaster objBranchGrp = new bllSpanPickupMaster(CurrentUserObj);
+                    BLL.bllSpanPickupMaster objBranchGrp = new BLL.bllSpanPickupMaster(CurrentUserObj);
                     _Result = objBranchGrp.getSpanPickUpDetails();
                 }
                 else
@@ -980,7 +980,7 @@ namespace FenraTo.MasterProxy
             {
                 if (TwoTier)
                 {
-                    bllSpanPickupMaster objSpanPickup = new bllSpanPickupMaster(CurrentUserObj);
+                    BLL.bllSpanPickupMaster objSpanPickup = new BLL.bllSpanPickupMaster(CurrentUserObj);
                     _Result = objSpanPickup.ChargeCodeSearch(tcmainstring);
                 }
                 else
