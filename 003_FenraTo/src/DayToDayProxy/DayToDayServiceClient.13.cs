@@ -40,11 +40,6 @@ namespace FenraTo.DayToDayProxy {
             } while (!object.ReferenceEquals(current, original));
         }
         
-        /// <summary>
-        /// Each completion event stores its handlers in its own field, so subscribing to one
-        /// operation never affects another; the field named here must stay paired with this event
-        /// in both accessors, or handlers will be added to one list and removed from another.
-        /// </summary>
         public event System.EventHandler<getMasterDtlsCompletedEventArgs> getMasterDtlsCompleted;
         
         public event System.EventHandler<CompanyForExchange_BooktypeCompletedEventArgs> CompanyForExchange_BooktypeCompleted;
@@ -69,14 +64,7 @@ namespace FenraTo.DayToDayProxy {
         
         public event System.EventHandler<getLiquidbeesCompletedEventArgs> getLiquidbeesCompleted;
         
-        public event System.EventHandler<saveliquidbeesallocCompletedEventArgs> saveliquidbeesallocCompleted {
-            add {
-                AddCompletedHandler(ref this.abkd, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkd, value);
-            }
-        }
+        public event System.EventHandler<saveliquidbeesallocCompletedEventArgs> saveliquidbeesallocCompleted;
         
         public event System.EventHandler<checkisinCompletedEventArgs> checkisinCompleted;
         
@@ -84,63 +72,21 @@ namespace FenraTo.DayToDayProxy {
         
         public event System.EventHandler<GetBankAccountCompletedEventArgs> GetBankAccountCompleted;
         
-        public event System.EventHandler<GetReceiptRequestCompletedEventArgs> GetReceiptRequestCompleted {
-            add {
-                AddCompletedHandler(ref this.abkh, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkh, value);
-            }
-        }
+        public event System.EventHandler<GetReceiptRequestCompletedEventArgs> GetReceiptRequestCompleted;
         
-        public event System.EventHandler<GetClientReceiptRequestDetailsCompletedEventArgs> GetClientReceiptRequestDetailsCompleted {
-            add {
-                AddCompletedHandler(ref this.abki, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abki, value);
-            }
-        }
+        public event System.EventHandler<GetClientReceiptRequestDetailsCompletedEventArgs> GetClientReceiptRequestDetailsCompleted;
         
-        public event System.EventHandler<GetReceiptRequestInitialDataCompletedEventArgs> GetReceiptRequestInitialDataCompleted {
-            add {
-                AddCompletedHandler(ref this.abkj, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkj, value);
-            }
-        }
+        public event System.EventHandler<GetReceiptRequestInitialDataCompletedEventArgs> GetReceiptRequestInitialDataCompleted;
         
-        public event System.EventHandler<SetReceiptRequestCompletedEventArgs> SetReceiptRequestCompleted {
-            add {
-                AddCompletedHandler(ref this.abkk, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkk, value);
-            }
-        }
+        public event System.EventHandler<SetReceiptRequestCompletedEventArgs> SetReceiptRequestCompleted;
         
         /// <summary>
         /// Bulk update and bulk edit save carry no result payload, so they use the base
         /// AsyncCompletedEventArgs, which still exposes Error, Cancelled and UserState.
         /// </summary>
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> BulkUpdateCompleted {
-            add {
-                AddCompletedHandler(ref this.abkl, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkl, value);
-            }
-        }
+        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> BulkUpdateCompleted;
         
-        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> BulkEditSaveCompleted {
-            add {
-                AddCompletedHandler(ref this.abkm, value);
-            }
-            remove {
-                RemoveCompletedHandler(ref this.abkm, value);
-            }
-        }
+        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> BulkEditSaveCompleted;
         
         public event System.EventHandler<getImageCompletedEventArgs> getImageCompleted;
     }

@@ -310,52 +310,12 @@ namespace FenraTo.DayToDayProxy {
             return base.Channel.GetsearchtdsClient(tcFirmnumber, tcFiltercond, tcBranchFilter, tcSubstring);
         }
         
-        /// <summary>
-        /// Subscribing and unsubscribing go through a compare-and-swap loop rather than a lock, so
-        /// handlers can be added or removed from any thread without losing a concurrent change.
-        /// Delegates are immutable: each pass builds a new combined list and publishes it only if
-        /// the backing field still holds the snapshot it started from.
-        /// </summary>
         public event System.EventHandler<UpdateBulkbrokerageCompletedEventArgs> UpdateBulkbrokerageCompleted;
         
-        /// <summary>
-        /// Same lock-free add/remove pattern as the bulk brokerage event, kept on its own backing
-        /// field so each completion event has an independent subscriber list.
-        /// </summary>
         public event System.EventHandler<getBulkbrokeragedetCompletedEventArgs> getBulkbrokeragedetCompleted;
         
-        /// <summary>
-        /// Same lock-free add/remove pattern, on its own backing field, for product completion.
-        /// </summary>
         public event System.EventHandler<getProductCompletedEventArgs> getProductCompleted;
         
-        /// <summary>
-        /// Same lock-free add/remove pattern, on its own backing field, for square-off save
-        /// completion.
-        /// </summary>
-        public event System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs> OTPNonConfSqOffsaveCompleted {
-            add {
-                System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs> inValue = this.abdp;
-                System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs> comparand;
-                do
-                {
-                    comparand = inValue;
-                    System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs> value2 = (System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs>) System.Delegate.Combine(comparand, value);
-                    inValue = System.Threading.Interlocked.CompareExchange<System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs>>(ref this.abdp, value2, comparand);
-                }
-                while ((object) inValue != (object) comparand);
-            }
-            remove {
-                System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs> inValue = this.abdp;
-                System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs> comparand;
-                do
-                {
-                    comparand = inValue;
-                    System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs> value2 = (System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs>) System.Delegate.Remove(comparand, value);
-                    inValue = System.Threading.Interlocked.CompareExchange<System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs>>(ref this.abdp, value2, comparand);
-                }
-                while ((object) inValue != (object) comparand);
-            }
-        }        
+        public event System.EventHandler<OTPNonConfSqOffsaveCompletedEventArgs> OTPNonConfSqOffsaveCompleted;        
     }
 }

@@ -5,48 +5,7 @@ namespace FenraTo.MISReportProxy {
     
     public partial class MISReportsServiceClient : System.ServiceModel.ClientBase<MISReportsService>, MISReportsService {
         
-        /// <summary>
-        /// Subscribers are kept in the field adcr, and the accessors update it without a lock. Both
-        /// accessors follow the same compare-and-swap loop, so concurrent add and remove calls from
-        /// different threads cannot lose each other's changes.
-        /// </summary>
-        public event System.EventHandler<getDormantSuspensionDetailCompletedEventArgs> getDormantSuspensionDetailCompleted {
-            add {
-                System.EventHandler<getDormantSuspensionDetailCompletedEventArgs> handler = this.adcr;
-                System.EventHandler<getDormantSuspensionDetailCompletedEventArgs> eventHandler;
-                do {
-                    eventHandler = handler;
-                    // Delegate.Combine returns a new delegate and leaves the snapshot unchanged,
-                    // so a retry can simply combine again. Combining with a null value leaves the
-                    // list as it was, and the same handler added twice is kept twice.
-                    System.EventHandler<getDormantSuspensionDetailCompletedEventArgs> handler2 = ((System.EventHandler<getDormantSuspensionDetailCompletedEventArgs>)(System.Delegate.Combine(eventHandler, value)));
-                    // CompareExchange stores handler2 only if adcr still holds the snapshot taken
-                    // at the top of this pass, and it always returns the value adcr had. If
-                    // another thread changed adcr in between, the returned value differs from the
-                    // snapshot, the loop repeats with the newer value, and the combine is rebuilt
-                    // on top of it.
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adcr, handler2, eventHandler);
-                }
-                while ((System.Object)handler != (System.Object)eventHandler);
-            }
-            // Removing a handler from an empty list gives null, so adcr may be null after this
-            // accessor runs. Any code that raises the event has to check for null first.
-            remove {
-                System.EventHandler<getDormantSuspensionDetailCompletedEventArgs> handler = this.adcr;
-                System.EventHandler<getDormantSuspensionDetailCompletedEventArgs> eventHandler;
-                do {
-                    eventHandler = handler;
-                    // Delegate.Remove takes out the last occurrence of value only. If value was
-                    // never added, the list comes back unchanged and the swap writes the same
-                    // reference back.
-                    System.EventHandler<getDormantSuspensionDetailCompletedEventArgs> handler2 = ((System.EventHandler<getDormantSuspensionDetailCompletedEventArgs>)(System.Delegate.Remove(eventHandler, value)));
-                    // Remove is retried the same way as add, so a subscriber that is removed while
-                    // another thread is adding is not brought back by a stale snapshot.
-                    handler = System.Threading.Interlocked.CompareExchange(ref this.adcr, handler2, eventHandler);
-                }
-                while ((System.Object)handler != (System.Object)eventHandler);
-            }
-        }
+        public event System.EventHandler<getDormantSuspensionDetailCompletedEventArgs> getDormantSuspensionDetailCompleted;
         
         /// <summary>
         /// TotalClient is sent exactly as given, and none of the arguments is checked here.

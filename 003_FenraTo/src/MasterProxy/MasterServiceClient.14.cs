@@ -31,12 +31,6 @@ namespace FenraTo.MasterProxy {
             } while ((object)current != (object)previous);
         }
 
-        /// <summary>
-        /// Every event below follows the same pattern, each over its own backing field. Subscribe
-        /// and unsubscribe go through UpdateHandler, so screens on different threads can attach or
-        /// detach at the same time without losing a handler. The matching remove must name the same
-        /// field as its add, or detaching would miss the handler.
-        /// </summary>
         public event System.EventHandler<GetBeneficiaryMasterCompletedEventArgs> GetBeneficiaryMasterCompleted;
 
         public event System.EventHandler<BeneficiaryMasterDetailsCompletedEventArgs> BeneficiaryMasterDetailsCompleted;
@@ -51,14 +45,7 @@ namespace FenraTo.MasterProxy {
 
         public event System.EventHandler<GetDosCTCLTerminalCompletedEventArgs> GetDosCTCLTerminalCompleted;
 
-        public event System.EventHandler<getDirectClientMasterDetailsCompletedEventArgs> getDirectClientMasterDetailsCompleted {
-            add {
-                UpdateHandler(ref this.acga, value, true);
-            }
-            remove {
-                UpdateHandler(ref this.acga, value, false);
-            }
-        }
+        public event System.EventHandler<getDirectClientMasterDetailsCompletedEventArgs> getDirectClientMasterDetailsCompleted;
 
         public event System.EventHandler<GetDiectDPmasterCompletedEventArgs> GetDiectDPmasterCompleted;
 
