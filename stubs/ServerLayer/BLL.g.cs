@@ -949,6 +949,7 @@ namespace BLL
         public Model.clsZipFile getbenaccount(System.DateTime tdStartdate, System.DateTime tdenddate, int tnPledgetminus1, string tcExchangeOperation, int tnIncludeOwnPoaccount, string lcFileName, int tnNewFormat, string tcExchangecode, System.DateTime tcEndDate, int tnIgnoreRemissier, int tnSingleproaccount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getbenfilexport(string tcFilepath, string tcxmlfilename, System.DateTime dtstartdate, out string tcexporfile, string tcOperation, string tcExchangecode, int tnOldformat, string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMasterDetails(string tcSoftwareType, string tcOperator) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getPOAtoNBFCExport(string tcCertificatesubject, string tcDpcode, int tnDirectexport, string tcFilepath, string tcBentopoolXmlfile, System.DateTime tdExecutiondate, int tnEdpmversion, int tnSpeedeexport, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, string tcDepository, string tcTransfercriteria, string tcInstructiontype, int tnFreezerecords) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStockAgeing(int tnEntireexchange, string tcExchange, System.DateTime tdHoldingdate, string tcBeneficiaryfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStockAgeingDosfile(int tnEntireexchange, string tcExchange, System.DateTime tdTransactiondate, string tcBeneficiaryfilter, string tcFileName, int tnCopies, string p_OutputType, string tcBendpcodefilter, bool RunDate, bool RunTime, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -995,9 +996,11 @@ namespace BLL
     public class bllBenificiaryToPool
     {
         public bllBenificiaryToPool(Model.modUser CurrentUserObj) { }
+        public List<Model.clsZipFile> ExportDeliveryPosition(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, System.DateTime tdTransDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBeneficiaryToPool(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, System.DateTime tdHoldingupto, string tcDpid, int tnProductpickup, int tnNotionalentries, string tcDepository, string tcFilepath, System.DateTime tdTransactiondate, string tcTransfercritieria, string tcBackend, System.DateTime tdExecutiondate, string ClientCategory, ref string tblInstruction, int tnIgnoreSpanclient, int tnOfferforbuy, string tcScripcode, string tcExchangecode, string tcBooktypecode, int tnSettlement, int tnIgnorePledgeqty, System.DateTime tdPledgedate, int tnCusaaccount, ref string extraOutput, int tnUccInstruction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBenToPoolExport(string ListFileName, string BentopoolFile, string serial, string tcCertificatesubject, string tcDpcode, int tnDirectexport, int tndatasessionid, System.DateTime tdExecutiondate, string tcOperation, string tcTransfercriteria, int tnEdpmversion, int tnSpeedeexport, int tnPrefixformat, string tcTransferreasoncode, string tctransfer, int tnPhysicaltransfer, int tnOfferforbuy, int tnCusaaccount, ref string WarningMsg, string tcNseXmlfile, int tnEasiformat, int tnUccFormat, int tnBlockwithearlypayin) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDepositorName() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getDepositoryForDelPos() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNormalClients(string ClientCategory) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile UpdateSlipBookNumberUsed(int Used, string CBooktypeCode, int BookNumber, string slipBook, string ExchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1121,6 +1124,7 @@ namespace BLL
         public Model.clsZipFile GetBusinessDetails(System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOrderamount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPldgeUnPledgeDetails(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPledgeCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetPledgeDetails(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPledgeDtlsDosfile(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, string tcFileName, int tnCopies, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getUnMarkPledgeStock(string tcPledgeCode, string tcScripCode, string tcincludemarginacc, string tcclearbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveData(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, double tnBrFund, double tnStockValue, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1208,6 +1212,9 @@ namespace BLL
         public Model.clsZipFile getcashbankdetails(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, ref string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string ctxtFileName, int tncopgReportoutput, string tcPreFinYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getcashbankDos(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, string tcBranchcode, int tnProductcode, string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string tcCashbankName, int tncopgReportoutput, int tnEntireexchange, int tnEntirebranch, string TelnoFen, int tnEntFirm, string Firmname, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcproductDisp, string PreFinancialYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCashBankRegi(int tnClientAngleselection, string OptionName, string PreFinancialYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getCashBankSummary(object p0, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, string tcOption, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getCBankSummary(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getCBankSummaryDos(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, string tcBranchcode, int tnProductcode, string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string tcCashbankName, int tncopgReportoutput, int tnEntireexchange, int tnEntirebranch, string TelnoFen, int tnEntFirm, string Firmname, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcproductDisp, string tcPrOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateProcessGrid(System.Collections.Generic.List<Model.GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string ccboCbcode, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, bool RevDtEntDt, System.Collections.Generic.List<Model.getSeriesmaster> PickupSearies, ref string LcFileNamePath) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1227,6 +1234,13 @@ namespace BLL
         public string GetCashCompanyMasterView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref int SearchRecNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosCashCompanyMaster(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchCashCompanyMaster(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllCashDerFinPortfolio
+    {
+        public bllCashDerFinPortfolio(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetCashDerFinPortfolio(System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdFinancialstartdate, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend, string tcFirmfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCashEquivalents
@@ -1258,6 +1272,7 @@ namespace BLL
         public Model.clsZipFile getCashSegmentFill(string _OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDerBillBreakup(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, string tcProductfilter, string tcScripfilter, int tnExcludeOptionsbf) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDosActualprofitloss(Model.ModTurnoverSC _ActualprofitlossParam, string tcfilename, int tncopies, int tnFileType, string OptType, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getGlobalposadd(string tcXmlfile, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getJobbingDelivery(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmFilter, string OptType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPortfolioDosFile(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string tcOptionType, string tcCriteria, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPortfolioposition(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, string OptType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1692,6 +1707,14 @@ namespace BLL
         public string SetCourierMaster(Model.getCourierMaster vCourierParam, string UserAction, out string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllCreateNewFinancialYear
+    {
+        public bllCreateNewFinancialYear(Model.modUser CurrentUserObj) { }
+        public clsZipFile GetCreateNewFinancialYear() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Boolean GetTestConnection(string vUserName, string vPassword, string vServiceName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile SetNewFinancialYear(System.Collections.Generic.List<Model.SystemSupport.modCreateNewFinancialYear> vFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllCreateSignature
     {
         public bllCreateSignature(Model.modUser CurrentUserObj) { }
@@ -1755,10 +1778,23 @@ namespace BLL
     public class bllDashBoard
     {
         public bllDashBoard(Model.modUser CurrentUserObj) { }
+        public string GetCDSLClosingDate22(ref System.DateTime vClosingDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientImages(string vClientCode, int vFirmNo, string vDpBoid, string vSoftwareType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientInformation(string vClientCode, string Optype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientNotes(string vClientCode, string vSoftwareType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDashBoardSelectionCriteria(Model.modDashBoard vDashBoardCriteria, System.DateTime dTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDashBoradClientListTable(int nAngleSelection, string cOrderCriteria, string cMainString, string cSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getMiscDetails(string tcClientCode, Model.MISCDetails MISCDataContext) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetNSDLParam(string Clientcode, bool vIsFinanciaYear, bool vIsDpDetails, bool vIsHoldingDates, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile IVRLogDetails(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Nbfcctrl(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NSDLClientInformation(string p_ClientCode, bool p_IsHolding, bool p_IsTransaction, bool p_IsLedgerBalance, bool p_IsInstruction, bool p_IsFees, bool p_IsSignature, bool p_IsDemat, bool p_IsRemat, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, bool vCDSLAllHolding, System.DateTime vCDSLFromDate, System.DateTime vCDSLToDate, ref byte[] vSignature, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NSDLClientInstructions(string p_ClientCode, System.DateTime p_FromInstructionDate, System.DateTime p_ToInstructionDate, int p_FormSlipNo, int p_ToSlipNo, string p_SettlementNo, int p_InstructionsType, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NSDLClientWiseHolding(System.DateTime p_HoldingDate, System.DateTime p_ClosingDate, string p_FromClientCode, string p_ToClientCode, string p_FinYear, bool p_Ledgerbal, bool p_NoHolding, bool IsNSDL, int vFirmNumber, string vDp_ID, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NSDLClientWiseLedger(System.DateTime p_FromTransactionDate, System.DateTime p_ToTransactionDate, string p_FromClientCode, string p_ToClientCode, long p_SortOrder, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NSDLClientWiseTransaction(System.DateTime p_FromTransactionDate, System.DateTime p_ToTransactionDate, string p_FromClientCode, string p_ToClientCode, int p_SortOrder, string p_FinYear, bool p_HoldingLedgerbal, bool p_NoHolding, bool IsNSDL, int vFirmNumber, string vDp_ID, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDealerMaster
@@ -1927,7 +1963,9 @@ namespace BLL
     public class bllDirectPayout
     {
         public bllDirectPayout(Model.modUser CurrentUserObj) { }
+        public clsZipFile CtclExport(string tcExchange, string tcOperation, int tnchkSuccessflag) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ExportDirectpayout(Model.modDirectPayoutparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile ExportNotionalDemat(Model.modDirectPayoutparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAutobenformula(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBranchCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDirectPayoutddetails(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1967,6 +2005,7 @@ namespace BLL
     public class bllEarlyPayIn
     {
         public bllEarlyPayIn(Model.modUser CurrentUserObj) { }
+        public List<clsZipFile> ExportEarlyPayin(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnActualpayin, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, System.DateTime tdPreviousexecutiondate, bool tlPrincipaltoearlypayin, string tcTransfercriteria, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, int tnEasiformat, int tnDailyscripmaster, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetNotionalfile(string filename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2117,7 +2156,22 @@ namespace BLL
     public class bllFinanceScreen
     {
         public bllFinanceScreen(Model.modUser CurrentUserObj) { }
+        public clsZipFile getAccounts() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getAccountsAccCriteria(string strQuery) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientListDOS(string tcMainstring, FileDetailsFinStatement objFileDetailsFinStatement, FinancialGridFilter objFinancialGridFilter, FinanceFilterCriteria objFinanceFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientListDOS(int tnAngleselection, string tcMainstring, Model.FileDetailsFinStatement objFileDetailsFinStatement, Model.FinancialGridFilter objFinancialGridFilter, Model.FinanceFilterCriteria objFinanceFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientSubInfo(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getFinalSumAccCriteria(string strQuery) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetFinancialReportNameBll(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getFinancialstatement(FinanceFilterCriteria objFinanceFilterCriteria, FinancialGridFilter objFinancialGridFilter, bool IsLedgerTableUsed) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getFinancialstatement(DateTime tdStartdate, DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorestartdate, int tnIgnoreExchange, int tnParticularexchange, string tcExchangecode, int tnParticularbranch, string tcBranchcode, string tcFirmFilter, int tnEconfirmFlag, int tnPrintacctwithouttran) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getFirmNumbers(string ClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getFirmWithoutCurrent() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getOpeningBalance(int tnAngleselection, Model.FinanceFilterCriteria objFinanceFilterCriteria, string _ClientCode, System.Collections.Generic.List<Model.AllCompanies> listFirmsWithoutCurrent, System.DateTime _StartDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSelctDetails(string OptName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSelectionDetails(ref string lcDrColorIndicator, ref string lcCrColorIndicator) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSelectionDetailsForPrint() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllFirmIntialMarginExposureCalculation
@@ -2131,6 +2185,8 @@ namespace BLL
     public class bllFirmLvlSecurity
     {
         public bllFirmLvlSecurity(Model.modUser CurrentUserObj) { }
+        public clsZipFile getDosInternetTradingvolume(int tnEntiredates, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcExchangefilter, int tnFileType, int tncopies, string tcfilename, int tnStrikepriceplusprem, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getInternetTradingvolume(int tnEntiredates, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcExchangefilter, int tnStrikepriceplusprem, string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMasterLabelidentifier() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string updateMasterlabel(string tcMstLblxmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2255,7 +2311,9 @@ namespace BLL
     {
         public bllImportExchange(Model.modUser CurrentUserObj) { }
         public string BFTrans(string Exch, string GroupCode, int Vallan, double PrevSett, int nMethodType, int UseIntCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile FileImpExpstat(int tnTrandatechk, System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<Model.clsZipFile> focloseout(System.Collections.Generic.List<Model.ExchSpanMarginSC> _listFoclose, System.DateTime Dtransaction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetCALTATRAContract(List<ExchSpanMarginSC> lstCALTATRAContract) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCloseOutTranDate(System.DateTime tdTransactiondate, string OptionName, out System.Collections.Generic.List<Model.ModSettleExchMast> _clientList) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetExchangeDetails(string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<Model.clsZipFile> getExpoDemattrans(System.Collections.Generic.List<Model.ExchSpanMarginSC> _listExpoDem, ref string WarningMsg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2509,6 +2567,7 @@ namespace BLL
     public class bllLDClassLibrary
     {
         public bllLDClassLibrary(Model.modUser CurrentUserObj) { }
+        public string CommonRolesDetails(System.Collections.Generic.List<string> RoleButton, string AddRole, string EditRole, ref string DeleteRole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile CommonRolesDetails(string AddRole, string EditRole, string DeleteRole, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string DeleteLayout(Model.LetterLayout layout) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DownloadFileBll(string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2590,8 +2649,11 @@ namespace BLL
         public bllMarginStatus(Model.modUser CurrentUserObj) { }
         public System.Collections.Generic.List<string> GetDataMarginexcircallPDF(int tnLatestcircular, System.DateTime tdEnddate, string tcMainstring, string tcSubstring, string tcClispecfilter, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, int tnAngleselection, string tcClientfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, System.DateTime tdVardate, int tnMasterstock, string tcClientNameFilter, int tnExcludeeconfirm, string FileMiddleName, int tnCustomreport, string reportTypeName, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, int tnMasterAsAddition, int tnBenToPoolActual, int tnIgnorecusaaccount, System.DateTime tdBentopoolenddate, int tnIncludelasclientstock, int tnSegment, int tnPersonalvalfactor, int tnUseAgreementNumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMarginEmailDetails(System.DateTime tdTransDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile Marginclientdigitallist(System.DateTime tdTransactiondate, System.DateTime tdTranlessdate, int tnAngleselection, int tnDatasessionid, string tcClientfilter, string tcClientnamefilter, int tnExcludeeconfirm, string tcDigitalprovider, string tcFilepath, string ExistingZipFileName, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, System.DateTime tdVardate, int tnSegment) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile MarginClientList(System.DateTime tdTodaydate, System.DateTime tdTranlessdate, int tnAngleNumber, string tcClientfilter, string tcClientNameFilter, int tnExcludeeconfirm, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, System.DateTime tdVardate, int tnSegment, ref int dataSessionId) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Margincsvexport(int tnDatasessionid, string tcBackend, System.DateTime tdEnddate, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, System.DateTime tdMarketdate, System.DateTime tdVardate, string tcFilepath, ref string tcCsvfile, int tnScripvarmargin) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<string> Marginexcircall(int tnLatestcircular, System.DateTime tdEnddate, string tcMainstring, string tcSubstring, string tcClispecfilter, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, int tnAngleselection, string tcClientfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, System.DateTime tdVardate, int tnMasterstock, string tcClientNameFilter, int tnExcludeeconfirm, string FileMiddleName, int tnCustomreport, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, int tnMasterAsAddition, int tnBenToPoolActual, int tnIgnorecusaaccount, System.DateTime tdBentopoolenddate, int tnIncludelasclientstock, ref System.Collections.Generic.List<string> vXmlFileName, ref Model.clsZipFile ClientDet, ref string loCompanyDetails, int tnSegment, int tnPersonalvalfactor, int tnUseAgreementNumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile MarginStatusDeclarationDet(ref string DownLoadLocation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllMarketRate
@@ -2672,6 +2734,9 @@ namespace BLL
     public class bllNBFCValuation
     {
         public bllNBFCValuation(Model.modUser CurrentUserObj) { }
+        public clsZipFile ExportSEBIMTFDetails(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcOperation, string tcXmlFilename, double tnTotalfundsrequired, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecOperation, string tcBuySecExchangecode, string tcBuySecBooktypecode, int tnBuySecSettlement, DateTime tdMarketdate, int tnApplyelmrate, int tnNewformat, DateTime tdFinancedate, ref Model.clsZipFile loGrid, DateTime tdFinanceplusdate, int tnIncluderepledgestocks, int tnActualLedgermethod, string tcSqExchangecode, string tcSqBooktypecode, int tnSqSettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, int tnUseAgreementnumber, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getProductMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSEBIMTFDetails(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSecExchangecode, string tcSecBooktypecode, int tnSecSettlement, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecBuyExchangecode, string tcSecBuyBooktypecode, int tnSecBuySettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSebiMtfSqrOff(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, System.DateTime tdLedgerdate, int tnOnlyproductcr, string OptionName, int tnMtfvalfactor, double tnManualvalfactor, System.DateTime tdPreviousDt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getSEBQtrlySummary(int tnConsiderassettle, int tnIgnoreinstitution, int tnIgnoreSubbroker, int tnIgnoreclientwithzero) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStrikePriceDtls(string tcExchangeCode, string tcBookType, int tnSettlement, string tcCompCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2754,6 +2819,14 @@ namespace BLL
         public string GetNormalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllNormalInterDepository
+    {
+        public bllNormalInterDepository(Model.modUser CurrentUserObj) { }
+        public string ExportNotionalTransfer(string tcXmlfile, System.DateTime tdExecutiondate, int tnDirectexport, int tnTransnet, int tnSettlementPocket, string tcDepository, string tcOperation, string tcExchangecode, int tnSettlement, string tcGroupCode, string tcDpCode, string tcFiletoimport, out Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getNotionalTransfer(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcRcbdlfile, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, out string tcFiletoimport, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, System.DateTime tdExecutiondate, string tcFiletype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getNotionalTransferDosFile(string tcDepository, string tcAddress, string tcDpId, string tcFileName, string tcExchange, string tcBookType, int tnSettlement, string tcCMBPID, System.DateTime tdExecutionDate, string tcOutputFileName, int tnNoOfCopies, int tnExtraBlankLine, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllNotesPrefixMaster
     {
         public bllNotesPrefixMaster(Model.modUser CurrentUserObj) { }
@@ -2777,6 +2850,7 @@ namespace BLL
         public Model.clsZipFile getNotionalProfitLossDosFile(string Clientcodes, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNotionalReportNameBll(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripMaster(string tcMainString, string tcClientorScrip) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getShareIODematDosFile(string Clientcodes, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNotionalProfitLossSummary
@@ -2847,6 +2921,14 @@ namespace BLL
         public Model.clsZipFile getOperatorWiseProfileSetting() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProCliDtls(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveOperatorWiseProfileSetting(Model.ModOperatorWiseProfileSetting param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllOperatorWiseSecurity
+    {
+        public bllOperatorWiseSecurity(Model.modUser CurrentUserObj) { }
+        public clsZipFile getOperatorWiseDetail(string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getOperatorWiseSecurity(string Coperator, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveOperatorWiseSecurity(string tcFilename, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllOptionWriterBrokerage
@@ -2985,6 +3067,13 @@ namespace BLL
         public Model.clsZipFile ExProcPoacatMast(Model.PoacategoryParam vGetProcPoacatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getContentBranchFamily(int? vRecordnumber, bool AllRecords, bool Combo, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getPoacategory(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllPoolDetails
+    {
+        public bllPoolDetails(Model.modUser CurrentUserObj) { }
+        public clsZipFile getPoolDetails(Model.PoolDetailsparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getPoolDetailsDosfile(Model.PoolDetailsparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPortfolioPosition
@@ -3312,10 +3401,12 @@ namespace BLL
     {
         public bllSendEmail(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientdetails(string Calledfrom, string lcBranchfilter, string lcFamilyfilter, string lcClientfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientFiltereddetails(string lcBranchfilter, string lcFamilyfilter, string lcClientfilter, System.Collections.Generic.List<Model.SendEmailClientDetails> listClients) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getreportdetails(string CalledFrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getReportwiseBody(string RptCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveMailBody(System.Collections.Generic.List<Model.ReportDetailsEmailSend> listreports) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Data.DataTable SendDueDateEmail(System.Collections.Generic.List<Model.SendEmailClientDetails> listClients, string lcBranchfilter, string lcFamilyfilter, string lcClientfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string Serverfileupload(string tcSourcefile, string tcFilename, Model.modSendEmail param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllService1
@@ -3560,6 +3651,12 @@ namespace BLL
     {
         public bllSydaliaWMSReport(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile SpJavelineexport(Model.ModSydaliaWmsReport ModWMCReport, ref Model.clsZipFile SaveFile, ref string lcJavellinSuccessFileName, ref string lcJavellingErrorFileName, ref string lcJavellingLedgerFileName, ref string FileStatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllSystemConfigure
+    {
+        public bllSystemConfigure(Model.modUser CurrentUserObj) { }
+        public String SetSystemConfiguration(Model.SystemSupport.modSystemConfigure vSystemConfigure) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTeamLeaderMaster

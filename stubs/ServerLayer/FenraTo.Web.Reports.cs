@@ -1,4 +1,4 @@
-// Stand-in, not the report server: the report classes the MainReport/MainReports screens print through (callers
+// Stand-in, not the report server: the report classes the Master, MainReport and MainReports screens print through (callers
 // set their Parameters and hand them to ReportModel), and the report resources they read. Their layouts belong to
 // the report server, which is not part of this repository and is not rebuilt; creating one throws
 // NotSupportedException.
@@ -179,5 +179,159 @@ namespace FenraTo.Web.Reports
     public static class Resource
     {
         public static string STTSearchClient { get { throw new System.NotSupportedException(BLL.StandIn.Message); } }
+    }
+}
+
+// Master screens
+namespace FenraTo.Web.Reports
+{
+    public class AMLProfileMaster : DevExpress.XtraReports.UI.XtraReport
+    {
+        public AMLProfileMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BankMasterReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public BankMasterReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BrokerageSharingReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public BrokerageSharingReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class CTCLTerminalActiveReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public CTCLTerminalActiveReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class CTCLTerminalMasterReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public CTCLTerminalMasterReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class CarryForwardBrokerageReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public CarryForwardBrokerageReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class CashCompanyMaster : DevExpress.XtraReports.UI.XtraReport
+    {
+        public CashCompanyMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class ChequeBookReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public ChequeBookReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class ClientScripBrokerageReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public ClientScripBrokerageReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class CommoditySpecific : DevExpress.XtraReports.UI.XtraReport
+    {
+        public CommoditySpecific() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class ConsolidatedScripBrokerage : DevExpress.XtraReports.UI.XtraReport
+    {
+        public ConsolidatedScripBrokerage() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class DeliveryBrokerageReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public DeliveryBrokerageReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class DirectClientMReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public DirectClientMReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class DirectClientMasterReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public DirectClientMasterReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class EmailFaxReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public EmailFaxReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class FamilyMaster : DevExpress.XtraReports.UI.XtraReport
+    {
+        public FamilyMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class ISINReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public ISINReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class InstrumentMatReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public InstrumentMatReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class Master : DevExpress.XtraReports.UI.XtraReport
+    {
+        public Master() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class NarrationMastReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public NarrationMastReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class NormalBrokerageReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public NormalBrokerageReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class OpeningBalReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public OpeningBalReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class OptionWriterBrokerageReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public OptionWriterBrokerageReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class POAIDMaster : DevExpress.XtraReports.UI.XtraReport
+    {
+        public POAIDMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class PledgeeMaster : DevExpress.XtraReports.UI.XtraReport
+    {
+        public PledgeeMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class SetupAccountsReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public SetupAccountsReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class SlipBookReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public SlipBookReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class TerminalBrokerageReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public TerminalBrokerageReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class TerminalMaster : DevExpress.XtraReports.UI.XtraReport
+    {
+        public TerminalMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class TurnOverBrokerageReport : DevExpress.XtraReports.UI.XtraReport
+    {
+        public TurnOverBrokerageReport() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 }

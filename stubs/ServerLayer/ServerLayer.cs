@@ -14,6 +14,7 @@ namespace BLL
         public static byte[] getUncompressByteArray(byte[] bytes) { throw new System.NotSupportedException(StandIn.Message); }
         public static byte[] getUncompressByteArray(byte[] bytes, string Password) { throw new System.NotSupportedException(StandIn.Message); }
         public static string createZip(string ZipName, params string[] FileNames) { throw new System.NotSupportedException(StandIn.Message); }
+        public static System.Collections.Generic.IEnumerable<System.Collections.Generic.List<T>> SplitIntoChunks<T>(System.Collections.Generic.List<T> source, int chunkSize) { throw new System.NotSupportedException(StandIn.Message); }
     }
 }
 

@@ -172,11 +172,25 @@ classes = collections.OrderedDict()        # (ns, name) -> {'ctor': set of argco
 unresolved = []
 
 
+def client_classes():
+    names = set()
+    for dp, dn, fn in os.walk(SRC):
+        for f in fn:
+            if f.endswith('.cs'):
+                names |= set(re.findall(r'\bclass\s+(\w+)', open(os.path.join(dp, f), encoding='utf-8-sig', errors='replace').read()))
+    return names
+
+
+CLIENT_CLASSES = client_classes()
+
+
 def server_class(q):
     q = q.replace('global::', '')
     if '.' in q:
         ns, name = q.rsplit('.', 1)
         if ns in SERVER_NS: return SERVER_NS[ns], name
+    elif re.match(r'(bll|BLL|Bll|bal)[A-Z]\w*$', q) and q not in CLIENT_CLASSES:
+        return 'BLL', q   # named bare under the files' `using BLL;`
     return None
 
 
