@@ -26,7 +26,7 @@ namespace Model
         public string cMobileFamilyrelan { get; set; }
 
         [DataMember]
-        public string icCorrAddproofdate { get; set; }
+        public DateTime icCorrAddproofdate { get; set; }
 
         [DataMember]
         public string icCorrAddressproofcode { get; set; }
@@ -41,7 +41,7 @@ namespace Model
         public string icCorreisd { get; set; }
 
         [DataMember]
-        public string icPerAddproofdate { get; set; }
+        public DateTime icPerAddproofdate { get; set; }
 
         [DataMember]
         public string icPerAddressproofcode { get; set; }
@@ -128,7 +128,7 @@ namespace Model
         public string icuseraction { get; set; }
 
         [DataMember]
-        public string incorrpincode { get; set; }
+        public int incorrpincode { get; set; }
 
         [DataMember]
         public string inftpdir { get; set; }
@@ -137,7 +137,7 @@ namespace Model
         public string inmobile { get; set; }
 
         [DataMember]
-        public string inpincode { get; set; }
+        public int inpincode { get; set; }
 
         [DataMember]
         public string inreferred { get; set; }
@@ -146,6 +146,6 @@ namespace Model
         public string ipager { get; set; }
 
         [DataMember]
-        public string lnsameasper { get; set; }
+        public int lnsameasper { get; set; }
     }
 }

@@ -1150,73 +1150,73 @@ namespace Model
             set { SetValue(ref m_cTinIssuingCountryCode, value, "cTinIssuingCountryCode"); }
         }
 
-        private string m_dtIpvDateFH;
+        private DateTime m_dtIpvDateFH;
 
         [DataMember]
-        public string dtIpvDateFH
+        public DateTime dtIpvDateFH
         {
             get { return m_dtIpvDateFH; }
             set { SetValue(ref m_dtIpvDateFH, value, "dtIpvDateFH"); }
         }
 
-        private string m_dtIpvDateSH;
+        private DateTime m_dtIpvDateSH;
 
         [DataMember]
-        public string dtIpvDateSH
+        public DateTime dtIpvDateSH
         {
             get { return m_dtIpvDateSH; }
             set { SetValue(ref m_dtIpvDateSH, value, "dtIpvDateSH"); }
         }
 
-        private string m_dtSHcrsdeclaration;
+        private DateTime m_dtSHcrsdeclaration;
 
         [DataMember]
-        public string dtSHcrsdeclaration
+        public DateTime dtSHcrsdeclaration
         {
             get { return m_dtSHcrsdeclaration; }
             set { SetValue(ref m_dtSHcrsdeclaration, value, "dtSHcrsdeclaration"); }
         }
 
-        private string m_dtTHcrsdeclaration;
+        private DateTime m_dtTHcrsdeclaration;
 
         [DataMember]
-        public string dtTHcrsdeclaration
+        public DateTime dtTHcrsdeclaration
         {
             get { return m_dtTHcrsdeclaration; }
             set { SetValue(ref m_dtTHcrsdeclaration, value, "dtTHcrsdeclaration"); }
         }
 
-        private string m_dtcrsdeclaration;
+        private DateTime m_dtcrsdeclaration;
 
         [DataMember]
-        public string dtcrsdeclaration
+        public DateTime dtcrsdeclaration
         {
             get { return m_dtcrsdeclaration; }
             set { SetValue(ref m_dtcrsdeclaration, value, "dtcrsdeclaration"); }
         }
 
-        private string m_dtdeclaration;
+        private DateTime m_dtdeclaration;
 
         [DataMember]
-        public string dtdeclaration
+        public DateTime dtdeclaration
         {
             get { return m_dtdeclaration; }
             set { SetValue(ref m_dtdeclaration, value, "dtdeclaration"); }
         }
 
-        private string m_dtdeclarationFH;
+        private DateTime m_dtdeclarationFH;
 
         [DataMember]
-        public string dtdeclarationFH
+        public DateTime dtdeclarationFH
         {
             get { return m_dtdeclarationFH; }
             set { SetValue(ref m_dtdeclarationFH, value, "dtdeclarationFH"); }
         }
 
-        private string m_dtdeclarationSH;
+        private DateTime m_dtdeclarationSH;
 
         [DataMember]
-        public string dtdeclarationSH
+        public DateTime dtdeclarationSH
         {
             get { return m_dtdeclarationSH; }
             set { SetValue(ref m_dtdeclarationSH, value, "dtdeclarationSH"); }
@@ -1240,10 +1240,10 @@ namespace Model
             set { SetValue(ref m_icAddressproof, value, "icAddressproof"); }
         }
 
-        private string m_icAddressproofdate;
+        private DateTime m_icAddressproofdate;
 
         [DataMember]
-        public string icAddressproofdate
+        public DateTime icAddressproofdate
         {
             get { return m_icAddressproofdate; }
             set { SetValue(ref m_icAddressproofdate, value, "icAddressproofdate"); }
@@ -1276,10 +1276,10 @@ namespace Model
             set { SetValue(ref m_icAnyotherinformation, value, "icAnyotherinformation"); }
         }
 
-        private string m_icApplicationdate;
+        private DateTime m_icApplicationdate;
 
         [DataMember]
-        public string icApplicationdate
+        public DateTime icApplicationdate
         {
             get { return m_icApplicationdate; }
             set { SetValue(ref m_icApplicationdate, value, "icApplicationdate"); }
@@ -1294,19 +1294,19 @@ namespace Model
             set { SetValue(ref m_icApplicationnumber, value, "icApplicationnumber"); }
         }
 
-        private string m_icBankstatementdate;
+        private DateTime m_icBankstatementdate;
 
         [DataMember]
-        public string icBankstatementdate
+        public DateTime icBankstatementdate
         {
             get { return m_icBankstatementdate; }
             set { SetValue(ref m_icBankstatementdate, value, "icBankstatementdate"); }
         }
 
-        private string m_icBusinessdate;
+        private DateTime m_icBusinessdate;
 
         [DataMember]
-        public string icBusinessdate
+        public DateTime icBusinessdate
         {
             get { return m_icBusinessdate; }
             set { SetValue(ref m_icBusinessdate, value, "icBusinessdate"); }
@@ -1366,10 +1366,10 @@ namespace Model
             set { SetValue(ref m_icCorrAddressproof, value, "icCorrAddressproof"); }
         }
 
-        private string m_icCorrAddressproofdate;
+        private DateTime m_icCorrAddressproofdate;
 
         [DataMember]
-        public string icCorrAddressproofdate
+        public DateTime icCorrAddressproofdate
         {
             get { return m_icCorrAddressproofdate; }
             set { SetValue(ref m_icCorrAddressproofdate, value, "icCorrAddressproofdate"); }
@@ -2212,10 +2212,10 @@ namespace Model
             set { SetValue(ref m_icdocipvcode, value, "icdocipvcode"); }
         }
 
-        private string m_icdocipvdate;
+        private DateTime m_icdocipvdate;
 
         [DataMember]
-        public string icdocipvdate
+        public DateTime icdocipvdate
         {
             get { return m_icdocipvdate; }
             set { SetValue(ref m_icdocipvdate, value, "icdocipvdate"); }
@@ -2230,10 +2230,10 @@ namespace Model
             set { SetValue(ref m_icelecbill, value, "icelecbill"); }
         }
 
-        private string m_icelecbilldt;
+        private DateTime m_icelecbilldt;
 
         [DataMember]
-        public string icelecbilldt
+        public DateTime icelecbilldt
         {
             get { return m_icelecbilldt; }
             set { SetValue(ref m_icelecbilldt, value, "icelecbilldt"); }
@@ -2275,10 +2275,10 @@ namespace Model
             set { SetValue(ref m_icgasbill, value, "icgasbill"); }
         }
 
-        private string m_icgasbilldt;
+        private DateTime m_icgasbilldt;
 
         [DataMember]
-        public string icgasbilldt
+        public DateTime icgasbilldt
         {
             get { return m_icgasbilldt; }
             set { SetValue(ref m_icgasbilldt, value, "icgasbilldt"); }
@@ -2311,19 +2311,19 @@ namespace Model
             set { SetValue(ref m_icinspolicy, value, "icinspolicy"); }
         }
 
-        private string m_icinspolicydt;
+        private DateTime m_icinspolicydt;
 
         [DataMember]
-        public string icinspolicydt
+        public DateTime icinspolicydt
         {
             get { return m_icinspolicydt; }
             set { SetValue(ref m_icinspolicydt, value, "icinspolicydt"); }
         }
 
-        private string m_icleasedate;
+        private DateTime m_icleasedate;
 
         [DataMember]
-        public string icleasedate
+        public DateTime icleasedate
         {
             get { return m_icleasedate; }
             set { SetValue(ref m_icleasedate, value, "icleasedate"); }
@@ -2347,19 +2347,19 @@ namespace Model
             set { SetValue(ref m_icleaseplace, value, "icleaseplace"); }
         }
 
-        private string m_iclicensedt;
+        private DateTime m_iclicensedt;
 
         [DataMember]
-        public string iclicensedt
+        public DateTime iclicensedt
         {
             get { return m_iclicensedt; }
             set { SetValue(ref m_iclicensedt, value, "iclicensedt"); }
         }
 
-        private string m_iclicenseexpdt;
+        private DateTime m_iclicenseexpdt;
 
         [DataMember]
-        public string iclicenseexpdt
+        public DateTime iclicenseexpdt
         {
             get { return m_iclicenseexpdt; }
             set { SetValue(ref m_iclicenseexpdt, value, "iclicenseexpdt"); }
@@ -2419,19 +2419,19 @@ namespace Model
             set { SetValue(ref m_icpancardno, value, "icpancardno"); }
         }
 
-        private string m_icpassportdt;
+        private DateTime m_icpassportdt;
 
         [DataMember]
-        public string icpassportdt
+        public DateTime icpassportdt
         {
             get { return m_icpassportdt; }
             set { SetValue(ref m_icpassportdt, value, "icpassportdt"); }
         }
 
-        private string m_icpassportexpdt;
+        private DateTime m_icpassportexpdt;
 
         [DataMember]
-        public string icpassportexpdt
+        public DateTime icpassportexpdt
         {
             get { return m_icpassportexpdt; }
             set { SetValue(ref m_icpassportexpdt, value, "icpassportexpdt"); }
@@ -2464,10 +2464,10 @@ namespace Model
             set { SetValue(ref m_icrationcardno, value, "icrationcardno"); }
         }
 
-        private string m_icrationdt;
+        private DateTime m_icrationdt;
 
         [DataMember]
-        public string icrationdt
+        public DateTime icrationdt
         {
             get { return m_icrationdt; }
             set { SetValue(ref m_icrationdt, value, "icrationdt"); }
@@ -2491,10 +2491,10 @@ namespace Model
             set { SetValue(ref m_icregauth, value, "icregauth"); }
         }
 
-        private string m_icregdt;
+        private DateTime m_icregdt;
 
         [DataMember]
-        public string icregdt
+        public DateTime icregdt
         {
             get { return m_icregdt; }
             set { SetValue(ref m_icregdt, value, "icregdt"); }
@@ -2518,10 +2518,10 @@ namespace Model
             set { SetValue(ref m_icregplace, value, "icregplace"); }
         }
 
-        private string m_icresiagdt;
+        private DateTime m_icresiagdt;
 
         [DataMember]
-        public string icresiagdt
+        public DateTime icresiagdt
         {
             get { return m_icresiagdt; }
             set { SetValue(ref m_icresiagdt, value, "icresiagdt"); }
@@ -2545,10 +2545,10 @@ namespace Model
             set { SetValue(ref m_icresiagreement, value, "icresiagreement"); }
         }
 
-        private string m_icsocbilldt;
+        private DateTime m_icsocbilldt;
 
         [DataMember]
-        public string icsocbilldt
+        public DateTime icsocbilldt
         {
             get { return m_icsocbilldt; }
             set { SetValue(ref m_icsocbilldt, value, "icsocbilldt"); }
@@ -2581,10 +2581,10 @@ namespace Model
             set { SetValue(ref m_ictelbill, value, "ictelbill"); }
         }
 
-        private string m_ictelbilldt;
+        private DateTime m_ictelbilldt;
 
         [DataMember]
-        public string ictelbilldt
+        public DateTime ictelbilldt
         {
             get { return m_ictelbilldt; }
             set { SetValue(ref m_ictelbilldt, value, "ictelbilldt"); }
@@ -2626,19 +2626,19 @@ namespace Model
             set { SetValue(ref m_icucccontactperson, value, "icucccontactperson"); }
         }
 
-        private string m_icuccdtagreement;
+        private DateTime m_icuccdtagreement;
 
         [DataMember]
-        public string icuccdtagreement
+        public DateTime icuccdtagreement
         {
             get { return m_icuccdtagreement; }
             set { SetValue(ref m_icuccdtagreement, value, "icuccdtagreement"); }
         }
 
-        private string m_icuccdtdob;
+        private DateTime m_icuccdtdob;
 
         [DataMember]
-        public string icuccdtdob
+        public DateTime icuccdtdob
         {
             get { return m_icuccdtdob; }
             set { SetValue(ref m_icuccdtdob, value, "icuccdtdob"); }
@@ -2653,10 +2653,10 @@ namespace Model
             set { SetValue(ref m_icuseraction, value, "icuseraction"); }
         }
 
-        private string m_icvoterdt;
+        private DateTime m_icvoterdt;
 
         [DataMember]
-        public string icvoterdt
+        public DateTime icvoterdt
         {
             get { return m_icvoterdt; }
             set { SetValue(ref m_icvoterdt, value, "icvoterdt"); }

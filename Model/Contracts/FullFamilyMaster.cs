@@ -56,10 +56,10 @@ namespace Model
         public string CSTATE { get; set; }
 
         [DataMember]
-        public string DCLOSEDATE { get; set; }
+        public DateTime DCLOSEDATE { get; set; }
 
         [DataMember]
-        public string DOPENINGDATE { get; set; }
+        public DateTime DOPENINGDATE { get; set; }
 
         [DataMember]
         public string CATLASID { get; set; }

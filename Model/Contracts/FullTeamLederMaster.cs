@@ -41,7 +41,7 @@ namespace Model
         public string CSTATE { get; set; }
 
         [DataMember]
-        public string NPINCODE { get; set; }
+        public int NPINCODE { get; set; }
 
         [DataMember]
         public string USERACTION { get; set; }

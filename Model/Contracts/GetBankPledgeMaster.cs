@@ -14,6 +14,6 @@ namespace Model
         public string CPLEDGEECODE { get; set; }
 
         [DataMember]
-        public string DCLOSUREDATE { get; set; }
+        public DateTime DCLOSUREDATE { get; set; }
     }
 }

@@ -14,7 +14,7 @@ namespace Model
         public string Exchange { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public int ProductCode { get; set; }

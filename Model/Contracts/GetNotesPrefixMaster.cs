@@ -14,6 +14,6 @@ namespace Model
         public string Exchange { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public DateTime STARTDATE { get; set; }
 
         [DataMember]
-        public string ENDDATE { get; set; }
+        public DateTime ENDDATE { get; set; }
 
         [DataMember]
         public string EXCHANGE { get; set; }
@@ -32,7 +32,7 @@ namespace Model
         public string CUTOFFRATE { get; set; }
 
         [DataMember]
-        public string DVALIDUPTO { get; set; }
+        public DateTime DVALIDUPTO { get; set; }
 
         [DataMember]
         public string NFUTCHARGES { get; set; }

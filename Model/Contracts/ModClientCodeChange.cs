@@ -47,10 +47,10 @@ namespace Model
         public string CNEWBRANCHNAME { get; set; }
 
         [DataMember]
-        public string DENDDATE { get; set; }
+        public DateTime DENDDATE { get; set; }
 
         [DataMember]
-        public string DSTARTDATE { get; set; }
+        public DateTime DSTARTDATE { get; set; }
 
         [DataMember]
         public string CNEWCLIENTNAME { get; set; }

@@ -17,6 +17,6 @@ namespace Model
         public string CTCLDealerCode { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
     }
 }

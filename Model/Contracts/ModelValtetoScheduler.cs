@@ -38,7 +38,7 @@ namespace Model
         public int JobInterval { get; set; }
 
         [DataMember]
-        public string JobStartDate { get; set; }
+        public DateTime JobStartDate { get; set; }
 
         [DataMember]
         public DateTime JobStartTime { get; set; }
@@ -47,7 +47,7 @@ namespace Model
         public byte[] jobParam { get; set; }
 
         [DataMember]
-        public string mcJobEndDateTime { get; set; }
+        public DateTime mcJobEndDateTime { get; set; }
 
         [DataMember]
         public string FileLocation { get; set; }
@@ -65,10 +65,10 @@ namespace Model
         public string FTPUserName { get; set; }
 
         [DataMember]
-        public string JobEndDate { get; set; }
+        public DateTime JobEndDate { get; set; }
 
         [DataMember]
-        public string JobEndTime { get; set; }
+        public DateTime JobEndTime { get; set; }
 
         [DataMember]
         public string EmailFrom { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class POAIDMasterEntity
     {
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }

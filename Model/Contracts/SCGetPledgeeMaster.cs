@@ -26,7 +26,7 @@ namespace Model
         public string DPID { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string PledgeeName { get; set; }

@@ -538,19 +538,19 @@ namespace Model
             set { SetValue(ref m_cvolbrok14, value, "cvolbrok14"); }
         }
 
-        private string m_dtCutOffDt;
+        private DateTime m_dtCutOffDt;
 
         [DataMember]
-        public string dtCutOffDt
+        public DateTime dtCutOffDt
         {
             get { return m_dtCutOffDt; }
             set { SetValue(ref m_dtCutOffDt, value, "dtCutOffDt"); }
         }
 
-        private string m_dtvalidupto;
+        private DateTime m_dtvalidupto;
 
         [DataMember]
-        public string dtvalidupto
+        public DateTime dtvalidupto
         {
             get { return m_dtvalidupto; }
             set { SetValue(ref m_dtvalidupto, value, "dtvalidupto"); }

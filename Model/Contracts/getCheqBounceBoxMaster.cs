@@ -14,6 +14,6 @@ namespace Model
         public string NBOXFULL { get; set; }
 
         [DataMember]
-        public string NTOTALENTRIESALLOWED { get; set; }
+        public decimal NTOTALENTRIESALLOWED { get; set; }
     }
 }

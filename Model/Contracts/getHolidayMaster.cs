@@ -11,7 +11,7 @@ namespace Model
         public DateTime HolidayDate { get; set; }
 
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public string HolidayDescription { get; set; }
