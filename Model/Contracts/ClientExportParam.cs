@@ -56,7 +56,7 @@ namespace Model
         public int IgnoreFirmNumber { get; set; }
 
         [DataMember]
-        public string endDate { get; set; }
+        public DateTime endDate { get; set; }
 
         [DataMember]
         public int entireBranches { get; set; }
@@ -74,7 +74,7 @@ namespace Model
         public string firmSelection { get; set; }
 
         [DataMember]
-        public string startDate { get; set; }
+        public DateTime startDate { get; set; }
 
         [DataMember]
         public string tcOptionType { get; set; }
@@ -92,7 +92,7 @@ namespace Model
         public int tnUserdefined1 { get; set; }
 
         [DataMember]
-        public string transactionDate { get; set; }
+        public DateTime transactionDate { get; set; }
 
         [DataMember]
         public string versionControl { get; set; }

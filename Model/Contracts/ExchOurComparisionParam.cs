@@ -35,10 +35,10 @@ namespace Model
         public string tcZonefilter { get; set; }
 
         [DataMember]
-        public string tdEnddate { get; set; }
+        public DateTime tdEnddate { get; set; }
 
         [DataMember]
-        public string tdStartdate { get; set; }
+        public DateTime tdStartdate { get; set; }
 
         [DataMember]
         public short tnAngleselection { get; set; }

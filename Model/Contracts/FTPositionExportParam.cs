@@ -41,7 +41,7 @@ namespace Model
         public string tcClientcode { get; set; }
 
         [DataMember]
-        public string tdTransactiondate { get; set; }
+        public DateTime tdTransactiondate { get; set; }
 
         [DataMember]
         public int tnDealerexchangeselection { get; set; }
@@ -62,7 +62,7 @@ namespace Model
         public string tcBooktypecode { get; set; }
 
         [DataMember]
-        public string tdRbirefdate { get; set; }
+        public DateTime tdRbirefdate { get; set; }
 
         [DataMember]
         public int tnCommoninternetdealer { get; set; }

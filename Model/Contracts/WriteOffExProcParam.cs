@@ -86,7 +86,7 @@ namespace Model
         public double inpledgerateperentry { get; set; }
 
         [DataMember]
-        public string inproductcode { get; set; }
+        public int inproductcode { get; set; }
 
         [DataMember]
         public int insinglecompany { get; set; }

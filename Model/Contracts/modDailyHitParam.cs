@@ -17,10 +17,10 @@ namespace Model
         public string tcOperatorname { get; set; }
 
         [DataMember]
-        public string tdDailendhitdate { get; set; }
+        public DateTime tdDailendhitdate { get; set; }
 
         [DataMember]
-        public string tdDailstarthitdate { get; set; }
+        public DateTime tdDailstarthitdate { get; set; }
 
         [DataMember]
         public int tnEntiremenu { get; set; }

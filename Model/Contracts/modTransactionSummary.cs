@@ -29,6 +29,6 @@ namespace Model
         public string CEXCHCODE { get; set; }
 
         [DataMember]
-        public string DTRANSACTIONDATE { get; set; }
+        public DateTime DTRANSACTIONDATE { get; set; }
     }
 }
