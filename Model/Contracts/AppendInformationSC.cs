@@ -7,10 +7,10 @@ namespace Model
     [DataContract]
     public class AppendInformationSC : ModelBase<AppendInformationSC>
     {
-        private string m_CCOMPANYLOGO;
+        private byte[] m_CCOMPANYLOGO;
 
         [DataMember]
-        public string CCOMPANYLOGO
+        public byte[] CCOMPANYLOGO
         {
             get { return m_CCOMPANYLOGO; }
             set { SetValue(ref m_CCOMPANYLOGO, value, "CCOMPANYLOGO"); }

@@ -35,28 +35,28 @@ namespace Model
         public DateTime DSTARTTRANSACTIONDATE { get; set; }
 
         [DataMember]
-        public decimal NJOURNALCREDIT { get; set; }
+        public double NJOURNALCREDIT { get; set; }
 
         [DataMember]
-        public decimal NJOURNALDEBIT { get; set; }
+        public double NJOURNALDEBIT { get; set; }
 
         [DataMember]
         public string CJOURNALVOUCHER { get; set; }
 
         [DataMember]
-        public string DJOURNALDATE { get; set; }
+        public DateTime DJOURNALDATE { get; set; }
 
         [DataMember]
-        public decimal NCHARGES { get; set; }
+        public double NCHARGES { get; set; }
 
         [DataMember]
-        public decimal NQUANTITY { get; set; }
+        public double NQUANTITY { get; set; }
 
         [DataMember]
-        public decimal NSDLCHARGE { get; set; }
+        public double NSDLCHARGE { get; set; }
 
         [DataMember]
-        public decimal NVALUE { get; set; }
+        public double NVALUE { get; set; }
 
         [DataMember]
         public string CACCOUNTCODE { get; set; }

@@ -88,10 +88,10 @@ namespace Model
             set { SetValue(ref m_tnPreviousyear, value, "tnPreviousyear"); }
         }
 
-        private string m_IndexSlcd;
+        private int m_IndexSlcd;
 
         [DataMember]
-        public string IndexSlcd
+        public int IndexSlcd
         {
             get { return m_IndexSlcd; }
             set { SetValue(ref m_IndexSlcd, value, "IndexSlcd"); }

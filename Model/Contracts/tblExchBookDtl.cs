@@ -41,7 +41,7 @@ namespace Model
         public string DEFAULTSERIESCODE { get; set; }
 
         [DataMember]
-        public string DENDDATE { get; set; }
+        public DateTime DENDDATE { get; set; }
 
         [DataMember]
         public DateTime DJVDATE { get; set; }
