@@ -26,7 +26,7 @@ namespace Model
         public string Exchange { get; set; }
 
         [DataMember]
-        public string Marketdt { get; set; }
+        public DateTime Marketdt { get; set; }
 
         [DataMember]
         public string Provisionalstr { get; set; }
@@ -59,7 +59,7 @@ namespace Model
         public string tcOperation { get; set; }
 
         [DataMember]
-        public string tdTransactiondate { get; set; }
+        public DateTime tdTransactiondate { get; set; }
 
         [DataMember]
         public int tnAuctionExch { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class tblDebtCredtAgeing
     {
         [DataMember]
-        public string NINACTIVE { get; set; }
+        public int NINACTIVE { get; set; }
 
         [DataMember]
         public string CBRANCHCODE { get; set; }

@@ -80,3 +80,38 @@ namespace DevExpress.Xpf.Grid
         public int GetHandleByListIndex(int listIndex) { return listIndex; }
     }
 }
+
+namespace DevExpress.XtraReports.UI
+{
+    public partial class XtraReport : DevExpress.XtraReports.IReport
+    {
+        public DevExpress.XtraReports.Parameters.ParameterCollection Parameters { get; } = new DevExpress.XtraReports.Parameters.ParameterCollection();
+        public void CreateDocument(params object[] args) { }
+    }
+}
+
+namespace DevExpress.XtraReports.Parameters
+{
+    public class Parameter
+    {
+        public string Name { get; set; }
+        public object Value { get; set; }
+        public bool Visible { get; set; }
+    }
+
+    // A report's parameters by name; a name not held yet is added, so callers may set its value.
+    public class ParameterCollection : System.Collections.ObjectModel.Collection<Parameter>
+    {
+        public Parameter this[string name]
+        {
+            get
+            {
+                foreach (Parameter p in this)
+                    if (p.Name == name) return p;
+                Parameter added = new Parameter { Name = name, Visible = true };
+                Add(added);
+                return added;
+            }
+        }
+    }
+}
