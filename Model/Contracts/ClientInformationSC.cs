@@ -152,13 +152,13 @@ namespace Model
         public bool Cfiiclient { get; set; }
 
         [DataMember]
-        public string Chargeservicetax { get; set; }
+        public bool Chargeservicetax { get; set; }
 
         [DataMember]
-        public string Chargestttax { get; set; }
+        public bool Chargestttax { get; set; }
 
         [DataMember]
-        public string Chargeturnovertax { get; set; }
+        public bool Chargeturnovertax { get; set; }
 
         [DataMember]
         public bool Cinstitutionclient { get; set; }
@@ -170,10 +170,10 @@ namespace Model
         public bool CorrSameasPer { get; set; }
 
         [DataMember]
-        public string Cothercharges { get; set; }
+        public bool Cothercharges { get; set; }
 
         [DataMember]
-        public string Cstampcharges { get; set; }
+        public bool Cstampcharges { get; set; }
 
         [DataMember]
         public bool Cwarehousingclient { get; set; }

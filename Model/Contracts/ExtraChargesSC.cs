@@ -20,24 +20,24 @@ namespace Model
         public bool Cfobrokerage { get; set; }
 
         [DataMember]
-        public string Chargeservicetax { get; set; }
+        public bool Chargeservicetax { get; set; }
 
         [DataMember]
-        public string Chargestttax { get; set; }
+        public bool Chargestttax { get; set; }
 
         [DataMember]
-        public string Chargeturnovertax { get; set; }
+        public bool Chargeturnovertax { get; set; }
 
         [DataMember]
         public string Conesidebrok { get; set; }
 
         [DataMember]
-        public string Cothercharges { get; set; }
+        public bool Cothercharges { get; set; }
 
         [DataMember]
         public string Cpassonlotwisebrok { get; set; }
 
         [DataMember]
-        public string Cstampcharges { get; set; }
+        public bool Cstampcharges { get; set; }
     }
 }

@@ -27,5 +27,8 @@ namespace Model
 
         [DataMember]
         public int NNBFCFIRM { get; set; }
+
+        [DataMember]
+        public string CSHORTNAME { get; set; }
     }
 }

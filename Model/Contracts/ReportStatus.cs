@@ -180,5 +180,8 @@ namespace Model
 
         [DataMember]
         public int totalCount { get; set; }
+
+        [DataMember]
+        public string ConfirmationNumber { get; set; }
     }
 }

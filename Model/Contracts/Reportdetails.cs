@@ -24,5 +24,8 @@ namespace Model
 
         [DataMember]
         public string Multiselection { get; set; }
+
+        [DataMember]
+        public string ReportName { get; set; }
     }
 }

@@ -102,5 +102,17 @@ namespace Model
 
         [DataMember]
         public int tnSpecialvallan { get; set; }
+
+        [DataMember]
+        public string tcPledgeId { get; set; }
+
+        [DataMember]
+        public int tnVallan { get; set; }
+
+        [DataMember]
+        public int tnangleselection { get; set; }
+
+        [DataMember]
+        public int tnpledgeselction { get; set; }
     }
 }

@@ -165,5 +165,11 @@ namespace Model
 
         [DataMember]
         public string Value { get; set; }
+
+        [DataMember]
+        public string A_C { get; set; }
+
+        [DataMember]
+        public string CCLNTSHTNAME { get; set; }
     }
 }

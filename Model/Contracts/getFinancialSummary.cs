@@ -12,5 +12,11 @@ namespace Model
 
         [DataMember]
         public string CODE { get; set; }
+
+        [DataMember]
+        public double CRNETFIG { get; set; }
+
+        [DataMember]
+        public double DRNETFIG { get; set; }
     }
 }

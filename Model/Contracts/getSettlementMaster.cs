@@ -156,5 +156,14 @@ namespace Model
 
         [DataMember]
         public string SETTLEMENT_NO_NEXT { get; set; }
+
+        [DataMember]
+        public string CTCLID { get; set; }
+
+        [DataMember]
+        public DateTime TRADEDATE { get; set; }
+
+        [DataMember]
+        public string cSEGSETTACCT { get; set; }
     }
 }

@@ -33,5 +33,32 @@ namespace Model
 
         [DataMember]
         public DateTime tplusreceiptdate { get; set; }
+
+        [DataMember]
+        public string BookType { get; set; }
+
+        [DataMember]
+        public string ComnExchtype { get; set; }
+
+        [DataMember]
+        public string Exchtype { get; set; }
+
+        [DataMember]
+        public string MergeBookType { get; set; }
+
+        [DataMember]
+        public string cOutputFormat { get; set; }
+
+        [DataMember]
+        public int ComnEntireExch { get; set; }
+
+        [DataMember]
+        public int EntireExch { get; set; }
+
+        [DataMember]
+        public int EntrSegmnt { get; set; }
+
+        [DataMember]
+        public int tnCliforshortstockdays { get; set; }
     }
 }

@@ -78,5 +78,53 @@ namespace Model
 
         [DataMember]
         public string ROWID { get; set; }
+
+        [DataMember]
+        public string cOperation { get; set; }
+
+        [DataMember]
+        public string CACTIVE { get; set; }
+
+        [DataMember]
+        public string cClientcode { get; set; }
+
+        [DataMember]
+        public string cBranchcode { get; set; }
+
+        [DataMember]
+        public string CBUYSELL { get; set; }
+
+        [DataMember]
+        public string cPangir { get; set; }
+
+        [DataMember]
+        public string cTermcode { get; set; }
+
+        [DataMember]
+        public string tcoldchequeno { get; set; }
+
+        [DataMember]
+        public string tcreceiptno { get; set; }
+
+        [DataMember]
+        public DateTime tdStartDate { get; set; }
+
+        [DataMember]
+        public DateTime tdEndDate { get; set; }
+
+        [DataMember]
+        public DateTime dtStartCreationDate { get; set; }
+
+        [DataMember]
+        public DateTime dtEndCreationDate { get; set; }
+
+        [DataMember]
+        public int tnIgnoreInst { get; set; }
+
+        [DataMember]
+        public int tnConsiderSet { get; set; }
+
+        [DataMember]
+        public int tnIgnoreSubBrok { get; set; }
     }
 }

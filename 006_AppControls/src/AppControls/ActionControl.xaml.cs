@@ -22,7 +22,7 @@ namespace AppControls
                         ExportToExcelFunc = null, RefreshFunc = null, OkFunc = null,
                         SMSFunc = null, ImportFunc = null, ExportFunc = null, SaveFunc = null,
                         ClearDataFunc = null, DeleteDataFunc = null, ScheduledJobFunc = null,
-                        InfoFunc = null, FindReplFunc = null, ChartFunc = null, WhatsAppFunc = null, SampleFileFunc = null, SplitFunc = null, SettingsFunc = null;
+                        InfoFunc = null, FindReplFunc = null, ChartFunc = null, WhatsAppFunc = null, SampleFileFunc = null, SplitFunc = null, SettingsFunc = null, LinkFunc = null;
         Dictionary<ButtonType, Button> ButtonHostType = null;
         public Dictionary<Button, ToolTip> DisposeTooltip = new Dictionary<Button, ToolTip>();
         bool showShortcuts = false;
@@ -320,6 +320,18 @@ namespace AppControls
         {
             var myControl = src as ActionControl;
             if ((bool)d.NewValue) myControl.SetOkButton(ButtonType.Export); else myControl.DeleteOkButton(ButtonType.Export);
+        }));
+
+        public bool ShowLink
+        {
+            get { return (bool)GetValue(ShowLinkProperty); }
+            set { SetValue(ShowLinkProperty, value); }
+        }
+        public static readonly DependencyProperty ShowLinkProperty =
+        DependencyProperty.Register("ShowLink", typeof(bool), typeof(ActionControl), new PropertyMetadata(false, (src, d) =>
+        {
+            var myControl = src as ActionControl;
+            if ((bool)d.NewValue) myControl.SetOkButton(ButtonType.Link); else myControl.DeleteOkButton(ButtonType.Link);
         }));
 
         public bool ShowSave
@@ -854,6 +866,14 @@ namespace AppControls
                         return;
                     }
                     break;
+                case ButtonType.Link:
+                    if (LinkFunc != null) LinkFunc();
+                    else
+                    {
+                        MessageBoxResult result = MessageBox.Show("No BrowseData Function specified");
+                        return;
+                    }
+                    break;
                 case ButtonType.SampleFile:
                     if (SampleFileFunc != null) SampleFileFunc();
                     else
@@ -1173,6 +1193,7 @@ namespace AppControls
             ChartFunc = null;
             WhatsAppFunc = null;
             SampleFileFunc = null;
+            LinkFunc = null;
             SplitFunc = null;
         }
     }

@@ -10,6 +10,11 @@ namespace DevExpress.Xpf.Editors
         public object Content { get; set; }
     }
 
+    public partial class SpinEdit
+    {
+        public bool AllowRoundOutOfRangeValue { get; set; }
+    }
+
     public partial class ProgressBarEdit
     {
         public bool ShowText { get; set; }
