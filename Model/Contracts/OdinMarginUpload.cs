@@ -152,13 +152,13 @@ namespace Model
         public string tcExchangecode { get; set; }
 
         [DataMember]
-        public string tdDpenddate { get; set; }
+        public DateTime tdDpenddate { get; set; }
 
         [DataMember]
-        public string tdDpstartdate { get; set; }
+        public DateTime tdDpstartdate { get; set; }
 
         [DataMember]
-        public string tdMarketdate { get; set; }
+        public DateTime tdMarketdate { get; set; }
 
         [DataMember]
         public int tnAddcusastockstodepositaspervar { get; set; }

@@ -56,10 +56,10 @@ namespace Model
         public int INONESIDECREDIT { get; set; }
 
         [DataMember]
-        public string INPRODUCTCODE { get; set; }
+        public int INPRODUCTCODE { get; set; }
 
         [DataMember]
-        public string INPRODUCTCODE2 { get; set; }
+        public int INPRODUCTCODE2 { get; set; }
 
         [DataMember]
         public int INPRODUCTSELECTION { get; set; }
@@ -83,10 +83,10 @@ namespace Model
         public int inignoreinactiveclient { get; set; }
 
         [DataMember]
-        public string tdEnddate { get; set; }
+        public DateTime tdEnddate { get; set; }
 
         [DataMember]
-        public string tdTransactiondate { get; set; }
+        public DateTime tdTransactiondate { get; set; }
 
         [DataMember]
         public string Status { get; set; }

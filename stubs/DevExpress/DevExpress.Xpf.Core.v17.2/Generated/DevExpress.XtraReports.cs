@@ -14,7 +14,7 @@ namespace DevExpress.XtraReports.UI
     public partial class DetailBand : DevExpress.XtraReports.UI.Band
     {
         public float HeightF { get; set; }
-        public System.Collections.ObjectModel.ObservableCollection<object> Controls { get; } = new System.Collections.ObjectModel.ObservableCollection<object>();
+        public DevExpress.XtraReports.UI.XRControlCollection Controls { get; } = new DevExpress.XtraReports.UI.XRControlCollection();
         public DevExpress.XtraPrinting.TextAlignment TextAlignment { get; set; }
         public string Name { get; set; }
         public DevExpress.XtraPrinting.PaddingInfo Padding { get; set; }

@@ -95,6 +95,25 @@ namespace DevExpress.XtraReports.UI
     }
 }
 
+namespace DevExpress.XtraReports.UI
+{
+    public class XRControlCollection : System.Collections.ObjectModel.Collection<XRControl>
+    {
+        public void AddRange(XRControl[] controls)
+        {
+            foreach (XRControl control in controls) Add(control);
+        }
+    }
+}
+
+namespace DevExpress.Xpf.Printing
+{
+    public partial class ReportServicePreviewModel
+    {
+        public string ServiceUri { get; set; }
+    }
+}
+
 namespace DevExpress.XtraReports.Parameters
 {
     public class Parameter
