@@ -1,0 +1,13 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class AdditionalinformSC
+    {
+        [DataMember]
+        public string ListItem { get; set; }
+    }
+}

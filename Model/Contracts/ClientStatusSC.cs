@@ -1,0 +1,10 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.Serialization;
+
+namespace Model
+{
+    [DataContract]
+    public class ClientStatusSC
+    {    }
+}
