@@ -30,6 +30,16 @@ namespace AppControls
     [ContentProperty("UserContent")]
     public class BaseControl : UserControl, IDisposable
     {
+        public string UploadFile(System.IO.FileInfo file, string fileName, UploadControl control, string columnName)
+        {
+            // Queues the file on the screen's upload control and starts sending it; the row keeps
+            // the name the file goes up under (its name without the local folder).
+            string serverName = System.IO.Path.GetFileName(fileName);
+            control.AddFile(serverName, file.OpenRead());
+            control.StartUpload();
+            return serverName;
+        }
+
         /// <summary>
         /// Takes the screen out of the element that holds it (MenuPage, when a single-instance
         /// screen closes).
