@@ -10,6 +10,11 @@ namespace DevExpress.Xpf.Editors
         public object Content { get; set; }
     }
 
+    public partial class SpinEdit
+    {
+        public bool AllowRoundOutOfRangeValue { get; set; }
+    }
+
     public partial class ProgressBarEdit
     {
         public bool ShowText { get; set; }
@@ -78,5 +83,59 @@ namespace DevExpress.Xpf.Grid
     public partial class GridControl
     {
         public int GetHandleByListIndex(int listIndex) { return listIndex; }
+    }
+}
+
+namespace DevExpress.XtraReports.UI
+{
+    public partial class XtraReport : DevExpress.XtraReports.IReport
+    {
+        public DevExpress.XtraReports.Parameters.ParameterCollection Parameters { get; } = new DevExpress.XtraReports.Parameters.ParameterCollection();
+        public void CreateDocument(params object[] args) { }
+    }
+}
+
+namespace DevExpress.XtraReports.UI
+{
+    public class XRControlCollection : System.Collections.ObjectModel.Collection<XRControl>
+    {
+        public void AddRange(XRControl[] controls)
+        {
+            foreach (XRControl control in controls) Add(control);
+        }
+    }
+}
+
+namespace DevExpress.Xpf.Printing
+{
+    public partial class ReportServicePreviewModel
+    {
+        public string ServiceUri { get; set; }
+    }
+}
+
+namespace DevExpress.XtraReports.Parameters
+{
+    public class Parameter
+    {
+        public string Name { get; set; }
+        public object Value { get; set; }
+        public bool Visible { get; set; }
+    }
+
+    // A report's parameters by name; a name not held yet is added, so callers may set its value.
+    public class ParameterCollection : System.Collections.ObjectModel.Collection<Parameter>
+    {
+        public Parameter this[string name]
+        {
+            get
+            {
+                foreach (Parameter p in this)
+                    if (p.Name == name) return p;
+                Parameter added = new Parameter { Name = name, Visible = true };
+                Add(added);
+                return added;
+            }
+        }
     }
 }
