@@ -155,6 +155,7 @@ def arg_type(e, folder, path, pos):
     if mm: return mm.group(1)
     if re.fullmatch(r'[\w.@]+', e0):
         return declared_type(e0.split('.')[-1].lstrip('@'), folder, path, pos)
+    if re.fullmatch(r'[\w.@]+\.(Trim|ToString|ToUpper|ToLower|Replace)\(.*\)', e0): return 'string'
     mm = re.fullmatch(r'default\((.+)\)', e0)
     if mm: return mm.group(1)
     mm = re.fullmatch(r'([\w.@]+)\.ToArray\(\)', e0)
@@ -206,6 +207,9 @@ def else_call(b, start, method, nargs, folder):
         e = close_of(b, m.end() - 1)
         return split_top(b[m.end():e])
     return None
+
+
+METHOD = re.compile(r'(?:public|private|internal|protected)\s+(?:(?:static|override|virtual|async|new)\s+)*([\w.]+(?:' + GEN + r')?(?:\[\])*)\s+\w+\s*\([^;{}]*\)\s*\{')
 
 
 def local(t):
@@ -266,6 +270,10 @@ def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, 
     mm = re.search(r'([\w.]+)\s*=\s*\(?\s*$', b[max(0, lhs_pos - 200):lhs_pos])
     t = mm and declared_type(mm.group(1).split('.')[-1], folder, path, call_start)
     if t and canon(t) not in ('object', 'Object'): ret = t
+    if re.search(r'\breturn\s*\(?\s*$', b[max(0, lhs_pos - 100):lhs_pos]):
+        # returned as it is: the enclosing method's return type
+        ms = list(METHOD.finditer(b, max(0, lhs_pos - 20000), lhs_pos))
+        if ms and ms[-1].group(1) not in ('void',): ret = ms[-1].group(1)
     if ret is None:
         ret = 'object'
         mm = re.search(r'([\w.]+)\s*=\s*\(?\s*$', b[max(0, lhs_pos - 200):lhs_pos])
@@ -278,6 +286,9 @@ def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, 
             ret = 'void'
         else:
             unresolved.append(f'{os.path.relpath(path, SRC)}:{line}: {cls[1]}.{method} return type')
+    if re.search(r'\bawait\s*\(?\s*$', b[max(0, lhs_pos - 100):lhs_pos]) and not ret.startswith('System.Threading.Tasks.Task'):
+        ret = 'void' if ret == 'void' else ret
+        ret = 'System.Threading.Tasks.Task' + ('' if ret == 'void' else f'<{ret}>')   # awaited by the caller
     types = [local(t) for t in types]; ret = local(ret)
     seen = set(); uniq = []
     for n in names:
