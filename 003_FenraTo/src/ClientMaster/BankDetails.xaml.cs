@@ -33,7 +33,7 @@ namespace FenraTo.ClientMaster
         }
         #region Properties
 
-        private App app = (App)Application.Current;
+        private FenraTo.App app = (FenraTo.App)Application.Current;
         private MasterServiceClient _MasterProxy = null;
         public List<BankDetailsSC> loclientdp = new List<BankDetailsSC>();
         public List<DPDetailsSC> loclientdp1 = new List<DPDetailsSC>();

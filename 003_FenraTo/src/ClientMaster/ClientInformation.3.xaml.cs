@@ -71,11 +71,11 @@ namespace FenraTo.ClientMaster
                                 // last order. A blank middle name therefore leaves a double space
                                 // between the other two parts.
                                 ClientInformationContext.NameAsPerPanNoVerification = PanFirstName.Trim() + " " + PanMiddleName.Trim() + " " + PanLastName.Trim();
-                                // iil is invoked only when something is attached. It runs after
+                                // PanNoVerified is invoked only when something is attached. It runs after
                                 // the verified name is stored on the context, so the name is
                                 // available when it runs.
-                                if (iil != null)
-                                    iil.Invoke(null, null);
+                                if (PanNoVerified != null)
+                                    PanNoVerified.Invoke(null, null);
                                 MyMessageHelper.ShowMessage(Message);
                             }
                             else

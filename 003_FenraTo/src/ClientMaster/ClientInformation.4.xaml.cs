@@ -41,7 +41,7 @@ namespace FenraTo.ClientMaster
                 // the service.
                 mClient = null;
             }
-            iil = null;
+            PanNoVerified = null;
             // Both duplicate-check buttons share one click handler, so each has to be detached on
             // its own.
             btnCheckMobile.Click -= btnCheckDuplicateValues_Click;

@@ -17,6 +17,7 @@ using DevExpress.Xpf.Grid;
 using TalteTra;
 using System.Reflection;
 using System.IO;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.Master
 {
@@ -1071,7 +1072,7 @@ namespace FenraTo.Master
             if (e.UserState.Equals("File"))
             {
                 bzyIndctr.IsBusy = false;
-                ErrorWindow.Result lobjResult = MessageHelper.Show("Do you want to create File?", "Confirmation", MsgBoxBtnType.YESNO);
+                ErrorWindow.Result lobjResult = MessageHelper.Show("Do you want to create File?", "Confirmation", MsgBoxBtnType.YesNo);
                 if (lobjResult == ErrorWindow.Result.Yes)
                 {
                     SaveFileDialog objSave = new SaveFileDialog();
@@ -1098,7 +1099,7 @@ namespace FenraTo.Master
             else if (e.UserState.Equals("Dos Preview"))
             {
                 bzyIndctr.IsBusy = false;
-                ErrorWindow.Result lobjResult = MessageHelper.Show("Do you want to open DOS Preview?", "Confirmation", MsgBoxBtnType.YESNO);
+                ErrorWindow.Result lobjResult = MessageHelper.Show("Do you want to open DOS Preview?", "Confirmation", MsgBoxBtnType.YesNo);
                 if (lobjResult == ErrorWindow.Result.Yes)
                 {
                     byte[] objFileStream = e.Result.ZipStream;
@@ -1151,8 +1152,8 @@ namespace FenraTo.Master
                         MessageHelper.Show(e.Error.Message);
                         return;
                     }
-                    ErrorWindow.Result objResult = MessageHelper.Show("Record " + CurrCRUDState + " Successfully.", "Depository Participant", MsgBoxBtnType.OK);
-                    if (objResult == ErrorWindow.Result.OK)
+                    ErrorWindow.Result objResult = MessageHelper.Show("Record " + CurrCRUDState + " Successfully.", "Depository Participant", MsgBoxBtnType.Ok);
+                    if (objResult == ErrorWindow.Result.Ok)
                     {
                         if (str.ToUpperInvariant() == "UPDATE")
                         {
@@ -1216,8 +1217,8 @@ namespace FenraTo.Master
                         MessageHelper.Show(e.Error.Message);
                         return;
                     }
-                    ErrorWindow.Result objResult = MessageHelper.Show("Record " + CurrCRUDState + " Successfully.", "Broker Master", MsgBoxBtnType.OK);
-                    if (objResult == ErrorWindow.Result.OK)
+                    ErrorWindow.Result objResult = MessageHelper.Show("Record " + CurrCRUDState + " Successfully.", "Broker Master", MsgBoxBtnType.Ok);
+                    if (objResult == ErrorWindow.Result.Ok)
                     {
                         if (str.ToUpperInvariant() == "UPDATE")
                         {
@@ -1468,7 +1469,7 @@ namespace FenraTo.Master
                 loWebServer.getDpDetailsCompleted -= new EventHandler<ReportDataProxy.getDpDetailsCompletedEventArgs>(loWebServer_getDpDetailsCompleted);
                
                 bzyIndctr.IsBusy = false;
-                ErrorWindow.Result objResult = MessageHelper.Show("Do you want to open Window Preview?", "Confirmation", MsgBoxBtnType.YESNO);
+                ErrorWindow.Result objResult = MessageHelper.Show("Do you want to open Window Preview?", "Confirmation", MsgBoxBtnType.YesNo);
                 if (objResult == ErrorWindow.Result.Yes)
                 {
                     DeCompressor.UnZipFile(e.Result, ".xml");

@@ -145,7 +145,7 @@ namespace FenraTo.Master
             base.IsLoading = false;
             var funcR0 = MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.Open);
             if (funcR0 == ErrorWindow.Result.Open)
-                TalteTra.DeCompressor.UnZipFileOpen(DownloadFile);
+                FenraTo.DeCompressor.UnZipFileOpen(DownloadFile);
         }
         /// <summary>
         /// "Browse" selects the grid layout; any other value selects the export layout, in which

@@ -40,6 +40,7 @@ using FenraTo.LDErrorWriter;
 using DevExpress.XtraReports.UI;
 using FenraTo.Master;
 using FenraTo.AddonProxy;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.Master
 {
@@ -1007,7 +1008,7 @@ namespace FenraTo.Master
         }
         #endregion
 
-        private void GrConSetupAccounts_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConSetupAccounts_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;
@@ -1124,10 +1125,10 @@ namespace FenraTo.Master
                 DeCompressor.UnZipFile(e.Result, ".xml", false);
 
                 SetupAccountsReport SetupAccountsRpt = new SetupAccountsReport();
-                SetupAccountsRpt.Parameters["pcTelnoFen"].Value = FenraTo.ClientMaster.Helper.CurrentCompany.Telnofen;
-                SetupAccountsRpt.Parameters["pcFinancialYear"].Value = FenraTo.ClientMaster.Helper.CurrentCompany.FinancialYear;
-                SetupAccountsRpt.Parameters["pcCompanyAdd"].Value = FenraTo.ClientMaster.Helper.CurrentCompany.address1;
-                SetupAccountsRpt.Parameters["pcCompanyAdd1"].Value = FenraTo.ClientMaster.Helper.CurrentCompany.address2;
+                SetupAccountsRpt.Parameters["pcTelnoFen"].Value = FenraTo.CurrentCompany.Telnofen;
+                SetupAccountsRpt.Parameters["pcFinancialYear"].Value = FenraTo.CurrentCompany.FinancialYear;
+                SetupAccountsRpt.Parameters["pcCompanyAdd"].Value = FenraTo.CurrentCompany.address1;
+                SetupAccountsRpt.Parameters["pcCompanyAdd1"].Value = FenraTo.CurrentCompany.address2;
                 SetupAccountsRpt.Parameters["FromCode"].Value = _PrintOptionsSC.AlphaSelFrom;
                 SetupAccountsRpt.Parameters["ToCode"].Value = _PrintOptionsSC.AlphaSelTo;
                 SetupAccountsRpt.Parameters["FromFamilyName"].Value = _PrintOptionsSC.AlphaSelFrom;
@@ -2225,7 +2226,7 @@ namespace FenraTo.Master
                 mDos = ServiceFactory.CreateMyReportsClient();
                 int nNoOfCopies = ((_PrintOptionsSC.OutputIndex == 0) || (_PrintOptionsSC.OutputIndex == 1)) ? Convert.ToInt32(_PrintOptionsSC.NoofCopies) : 1;
                 mDos.GetDosSetupAccountsMasterCompleted += new EventHandler<FenraTo.ReportDataProxy.GetDosSetupAccountsMasterCompletedEventArgs>(mDos_GetDosSetupAccountsCompleted);
-                mDos.GetDosSetupAccountsMasterAsync(lcWhereStatement, _PrintOptionsSC.cFileName, nNoOfCopies, _PrintOptionsSC.OutputIndex, FenraTo.ClientMaster.Helper.CurrentCompany.Telnofen, _PrintOptionsSC.PrintOption);
+                mDos.GetDosSetupAccountsMasterAsync(lcWhereStatement, _PrintOptionsSC.cFileName, nNoOfCopies, _PrintOptionsSC.OutputIndex, FenraTo.CurrentCompany.Telnofen, _PrintOptionsSC.PrintOption);
             }
             else MessageHelper.Show("Output Type not Selected");
         }

@@ -170,7 +170,7 @@ namespace FenraTo.Master
             if (objPrintOptions.SendOutputTo.ToUpperInvariant() == "WINDOW PREVIEW")
             {
                 ErrorWindow.Result result = MessageHelper.Show("Do you want to open Window Preview?", "Confirmation", MsgBoxBtnType.YesNo);
-                if (result == ErrorWindow.Result.OK)
+                if (result == ErrorWindow.Result.Ok)
                 {
                     objPrintOptions.Close();
                     DeCompressor.UnZipFile(e.Result, ".xml");
@@ -196,7 +196,7 @@ namespace FenraTo.Master
                     if (objPrintOptions.SendOutputTo == "DOS Preview")
                     {
                         ErrorWindow.Result result = MessageHelper.Show("Do you want to open Dos Preview?", "Confirmation", MsgBoxBtnType.YesNo);
-                        if (result == ErrorWindow.Result.OK)
+                        if (result == ErrorWindow.Result.Ok)
                             PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 4);
                     }
                 }
@@ -336,7 +336,7 @@ namespace FenraTo.Master
                     if (DeCompressor.ErrorHandle(e.Error))
                     {
                         ErrorWindow.Result result = MessageHelper.Show("Record Inserted Successfully.", "Terminal Entity", MsgBoxBtnType.Ok);
-                        if (result == ErrorWindow.Result.OK)
+                        if (result == ErrorWindow.Result.Ok)
                         {
                             _listWholeTerminal.Add(_listTerminalGeneral[0]);
                             AddNewRecord();

@@ -41,7 +41,7 @@ namespace FenraTo.Master
                     // the save was sent.
                     ErrorWindow.Result result = MessageHelper.Show("Record " + CurrCRUDState + " Successfully");
                     crud.SetEnable(ButtonType.WorkDataGrid, true);
-                    if (result == ErrorWindow.Result.OK)
+                    if (result == ErrorWindow.Result.Ok)
                     {
                         // The focus change is queued through the dispatcher so that it runs after
                         // the message box has closed and the layout has settled.
@@ -138,7 +138,7 @@ namespace FenraTo.Master
                 {
                     ErrorWindow.Result result = MessageHelper.Show("Record " + CurrCRUDState + " Successfully");
                     crud.SetEnable(ButtonType.WorkDataGrid, true);
-                    if (result == ErrorWindow.Result.OK)
+                    if (result == ErrorWindow.Result.Ok)
                     {
                         // An insert leaves the form empty and editable for the next entry, and the
                         // transaction is cancelled.
@@ -192,7 +192,7 @@ namespace FenraTo.Master
                 {
                     ErrorWindow.Result result = MessageHelper.Show("Record " + CurrCRUDState + " Successfully");
                     crud.SetEnable(ButtonType.WorkDataGrid, true);
-                    if (result == ErrorWindow.Result.OK)
+                    if (result == ErrorWindow.Result.Ok)
                     {
                         if (CurrCRUDState.ToString() == "Inserted")
                         {

@@ -58,7 +58,7 @@ namespace FenraTo.Master
             catch (Exception ex)
             {
                 // Errors are logged and swallowed, so validation never fails because of them.
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

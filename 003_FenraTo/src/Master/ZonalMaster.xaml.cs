@@ -143,7 +143,7 @@ namespace FenraTo.Master
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -518,7 +518,7 @@ namespace FenraTo.Master
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -536,7 +536,7 @@ namespace FenraTo.Master
             }
             catch (Exception ex)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -654,7 +654,7 @@ namespace FenraTo.Master
             {
                 myPager.IsEnabled = true;
                 ErrorWindow.Result result = MessageHelper.Show("Record " + CurrCRUDState + " Successfully", CurrCRUDState, MsgBoxBtnType.Ok);
-                if (result == ErrorWindow.Result.OK && CurrCRUDState == "Inserted")
+                if (result == ErrorWindow.Result.Ok && CurrCRUDState == "Inserted")
                 {
                     this.Dispatcher.BeginInvoke(new Action(() =>
                     {

@@ -1125,7 +1125,7 @@ namespace FenraTo.Master.BrokerageMaster
         /// to the next cell of this row. Both work only in insert or edit mode and with no pending
         /// validation error.
         /// </summary>
-        private void GrConBSBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConBSBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             double? startslab = 0;
             double? endslab = 0;

@@ -304,7 +304,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found for Editing.", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found for Editing.", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -341,7 +341,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found for Deletion", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found for Deletion", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -363,7 +363,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -394,7 +394,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -438,7 +438,7 @@ namespace FenraTo.Master.BrokerageMaster
             else
             {
                 this.IsLoading = false;
-                MessageHelper.Show("Record " + CurrCRUDState + " Successfully", CurrCRUDState + " Successfully", MsgBoxBtnType.OK);
+                MessageHelper.Show("Record " + CurrCRUDState + " Successfully", CurrCRUDState + " Successfully", MsgBoxBtnType.Ok);
                 // After Deleted the first record is reloaded. After Inserted the form is cleared
                 // and left open for the next entry. After Updated the form is locked again and the
                 // pager is re-enabled.
@@ -699,7 +699,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
             catch (Exception e)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -713,7 +713,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
             catch (Exception e)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -795,7 +795,7 @@ namespace FenraTo.Master.BrokerageMaster
 
         }
 
-        private void GrConCFBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConCFBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;
@@ -1252,7 +1252,7 @@ namespace FenraTo.Master.BrokerageMaster
                         else
                         {
 
-                            MessageHelper.Show("No Detail Found.", "No Data", MsgBoxBtnType.OK);
+                            MessageHelper.Show("No Detail Found.", "No Data", MsgBoxBtnType.Ok);
                         }
                     }
                 }

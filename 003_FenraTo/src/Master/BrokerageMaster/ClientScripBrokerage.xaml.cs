@@ -1127,7 +1127,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
         }
 
-        private void GrConCSBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConCSBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;

@@ -19,6 +19,7 @@ using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.Master.BrokerageMaster
 {
@@ -822,7 +823,7 @@ namespace FenraTo.Master.BrokerageMaster
 
         #region GridView Keydown Event
 
-        private void GrConCSBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConCSBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;

@@ -33,6 +33,7 @@ using TalteTra;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.AddonProxy;
+using ButtonType = AppControls.ButtonType;
 #endregion
 
 
@@ -291,7 +292,7 @@ namespace FenraTo.Master.BrokerageMaster
         /// adds a slab. Tab or Enter on an earlier row rewrites the next row's Start from this
         /// row's End.
         /// </summary>
-        private void GrConDelvBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConDelvBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
             {
             var view = sender as TableView;
             var grid = view.Grid;

@@ -1672,7 +1672,7 @@ namespace FenraTo.Master.BrokerageMaster
                 // The message reads, for example, "Record Inserted Successfully", built from the
                 // CRUD state.
                 AppControls.ErrorWindow.Result result = MessageHelper.Show("Record " + CurrCRUDState.ToString() + " Successfully");
-                if (result == AppControls.ErrorWindow.Result.OK)
+                if (result == AppControls.ErrorWindow.Result.Ok)
                 {
                     grVwNormalBrok.RowCellMenuCustomizations.Remove(addRowItem);
                     grVwNormalBrok.RowCellMenuCustomizations.Remove(deleteRowItem);

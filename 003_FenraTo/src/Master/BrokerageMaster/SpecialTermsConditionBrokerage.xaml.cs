@@ -927,7 +927,7 @@ namespace FenraTo.Master.BrokerageMaster
 
                 #region Yes/No
                 // if Save Data 
-                if (result == ErrorWindow.Result.OK)
+                if (result == ErrorWindow.Result.Ok)
                 {
                     this.IsLoading = true;
                     mClient = ServiceFactory.CreateMasterClient();

@@ -919,7 +919,7 @@ namespace FenraTo.Master.BrokerageMaster
                 loTerminalBrokerageReport.Parameters["IMXMLFile"].Value = e.Result.ZipName.Replace(".zip", "");
 
                 _Report = loTerminalBrokerageReport;
-                new ReportModel((IReport)_Report, (BaseControl)this);
+                new ReportModel((DevExpress.XtraReports.IReport)_Report, (BaseControl)this);
             }
             else if (e.UserState.Equals("Dos Preview") | e.UserState.Equals("File") | e.UserState.Equals("Printer"))
             {
@@ -1129,7 +1129,7 @@ namespace FenraTo.Master.BrokerageMaster
                 return;
             }
         }
-        void GrConTermlBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        void GrConTermlBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView _tableView = sender as TableView;
             GridControl grid = _tableView.Grid;

@@ -409,7 +409,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result lo_Result = MessageHelper.Show("No Detail Found for Editing.", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result lo_Result = MessageHelper.Show("No Detail Found for Editing.", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -453,7 +453,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result lo_Result = MessageHelper.Show("No Detail Found for Deletion", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result lo_Result = MessageHelper.Show("No Detail Found for Deletion", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -470,7 +470,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result lo_Result = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result lo_Result = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -491,7 +491,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result lo_Result = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result lo_Result = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -947,7 +947,7 @@ namespace FenraTo.Master.BrokerageMaster
 
         #region Grid Related
 
-        private void GrConTOBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConTOBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;
@@ -1082,7 +1082,7 @@ namespace FenraTo.Master.BrokerageMaster
 
                 if (dEnd == 0)
                 {
-                    ErrorWindow.Result lo_Result = MessageHelper.Show("End Slab Rate Cannot be Zero", "End Slab Rate Problem", MsgBoxBtnType.OK);
+                    ErrorWindow.Result lo_Result = MessageHelper.Show("End Slab Rate Cannot be Zero", "End Slab Rate Problem", MsgBoxBtnType.Ok);
                     this.Dispatcher.BeginInvoke(() =>
                     {
                         GrConTOBrok.Focus();
@@ -1091,7 +1091,7 @@ namespace FenraTo.Master.BrokerageMaster
                 }
                 else if (dEnd < dStart)
                 {
-                    ErrorWindow.Result lo_Result = MessageHelper.Show("End Slab Rate Cannot be Less than Start Slab Rate", "End Slab Rate Problem", MsgBoxBtnType.OK);
+                    ErrorWindow.Result lo_Result = MessageHelper.Show("End Slab Rate Cannot be Less than Start Slab Rate", "End Slab Rate Problem", MsgBoxBtnType.Ok);
                     this.Dispatcher.BeginInvoke(() =>
                     {
                         GrConTOBrok.Focus();
@@ -1100,7 +1100,7 @@ namespace FenraTo.Master.BrokerageMaster
                 }
                 else if (dEnd > MAXLIMITRS)
                 {
-                    ErrorWindow.Result lo_Result = MessageHelper.Show("End Slab Rate Cannot be Greater than 9999999999999.99", "End Slab Rate Problem", MsgBoxBtnType.OK);
+                    ErrorWindow.Result lo_Result = MessageHelper.Show("End Slab Rate Cannot be Greater than 9999999999999.99", "End Slab Rate Problem", MsgBoxBtnType.Ok);
                     this.Dispatcher.BeginInvoke(() =>
                     {
                         GrConTOBrok.Focus();
@@ -1109,7 +1109,7 @@ namespace FenraTo.Master.BrokerageMaster
                 }
                 else if (dBrok == 0)
                 {
-                    ErrorWindow.Result lo_Result = MessageHelper.Show("Brokerage Slab Rate Should be Greater than Zero", "Brokerage Slab Rate Problem", MsgBoxBtnType.OK);
+                    ErrorWindow.Result lo_Result = MessageHelper.Show("Brokerage Slab Rate Should be Greater than Zero", "Brokerage Slab Rate Problem", MsgBoxBtnType.Ok);
                     this.Dispatcher.BeginInvoke(() =>
                     {
                         GrConTOBrok.Focus();
@@ -1118,7 +1118,7 @@ namespace FenraTo.Master.BrokerageMaster
                 }
                 else if (dDBrok == 0)
                 {
-                    ErrorWindow.Result lo_Result = MessageHelper.Show("Brokerage Slab Rate Should be Greater than Zero", "Brokerage Slab Rate Problem", MsgBoxBtnType.OK);
+                    ErrorWindow.Result lo_Result = MessageHelper.Show("Brokerage Slab Rate Should be Greater than Zero", "Brokerage Slab Rate Problem", MsgBoxBtnType.Ok);
                     this.Dispatcher.BeginInvoke(() =>
                     {
                         GrConTOBrok.Focus();
@@ -1461,7 +1461,7 @@ namespace FenraTo.Master.BrokerageMaster
                     }
                     else
                     {
-                        MessageHelper.Show("No Detail Found.", "No Data", MsgBoxBtnType.OK);
+                        MessageHelper.Show("No Detail Found.", "No Data", MsgBoxBtnType.Ok);
                     }
 
                     IsLoading = false;

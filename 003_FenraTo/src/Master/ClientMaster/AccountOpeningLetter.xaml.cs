@@ -1619,7 +1619,7 @@ namespace FenraTo.Master.ClientMaster
                 }
                 else
                 {
-                    AppControls.ErrorWindow.Result Alert = AppControls.MessageHelper.Show("PDF Exported successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.OKCancel);
+                    AppControls.ErrorWindow.Result Alert = AppControls.MessageHelper.Show("PDF Exported successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.OkCancel);
                     if (Alert == ErrorWindow.Result.Yes)
                     {
                         try
@@ -1666,8 +1666,8 @@ namespace FenraTo.Master.ClientMaster
         private void DownloadEngine_DownloadFileCompleted(string DownloadFile)
         {
             IsLoading = false;
-            AppControls.ErrorWindow.Result Alert = AppControls.MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.OK);
-            if (Alert == ErrorWindow.Result.OK)
+            AppControls.ErrorWindow.Result Alert = AppControls.MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.Ok);
+            if (Alert == ErrorWindow.Result.Ok)
             {
                 DeCompressor.UnZipFileOpen(DownloadFile);
             }

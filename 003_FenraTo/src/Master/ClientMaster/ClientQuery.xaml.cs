@@ -540,7 +540,7 @@ namespace FenraTo.Master.ClientMaster
                 IsLoading = false;
                 return;
             }
-            else if (result == ErrorWindow.Result.OK)
+            else if (result == ErrorWindow.Result.Ok)
             {
                 lo_TelnoFen = CurrentCompany.Telnofen;
                 string lo_CompanyAddress = CurrentCompany.address1;
@@ -671,7 +671,7 @@ namespace FenraTo.Master.ClientMaster
             try
             {
                 ErrorWindow.Result _result = MessageHelper.Show("(Y) Save Grid Layout (N) Delete existing Layout ", "Save / Cancel", MsgBoxBtnType.SaveCancel);
-                if (_result == ErrorWindow.Result.OK)
+                if (_result == ErrorWindow.Result.Ok)
                 {
                     List<GetClientQuery> lsObject = grConFieldSelection.ItemsSource as List<GetClientQuery>;
                     byte[] test = DeCompressor.ExecuteCompressInByte<List<GetClientQuery>>(lsObject);
@@ -871,7 +871,7 @@ namespace FenraTo.Master.ClientMaster
             try
             {
                 ErrorWindow.Result _result = MessageHelper.Show("Would you like to Download File ?", "File Download", MsgBoxBtnType.YesNo);
-                if (_result == ErrorWindow.Result.OK)
+                if (_result == ErrorWindow.Result.Ok)
                 {
                     OpenFileDialog objFileDialog = new OpenFileDialog();
                     objFileDialog.Multiselect = false;
@@ -1647,7 +1647,7 @@ namespace FenraTo.Master.ClientMaster
             else if (DeCompressor.ErrorHandle(e.Error, "Error Message", null, "") && Option == "Export")
             {
                 ErrorWindow.Result _result = MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed");
-                if (_result == ErrorWindow.Result.OK)
+                if (_result == ErrorWindow.Result.Ok)
                 {
                     try
                     {

@@ -319,9 +319,9 @@ namespace FenraTo.Master.ClientMaster
                 // When the reply fails to unpack, _Getfile is still the empty clsZipFile made
                 // above, so the save prompt is offered with its ZipName.
                 _FileName = _Getfile.ZipName;
-                ErrorWindow.Result expoVal = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.OKCancel);
+                ErrorWindow.Result expoVal = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.OkCancel);
 
-                if (expoVal == ErrorWindow.Result.OK)
+                if (expoVal == ErrorWindow.Result.Ok)
                 {
                     objSFD = new SaveFileDialog();
                     objSFD.DefaultExt = "*.zip";

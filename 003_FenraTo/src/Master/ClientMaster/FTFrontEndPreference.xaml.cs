@@ -51,7 +51,7 @@ namespace FenraTo.Master.ClientMaster
             // Save stays off until loData_GetRelifrontendprefCompleted has filled the grid, so an
             // empty list is never uploaded from a fresh screen.
             myOperation.SetEnable(ButtonType.Save, false);
-            myOperation.SetEnable(ButtonType.OK, true);
+            myOperation.SetEnable(ButtonType.Ok, true);
             ShortCutBind();
         }
         #endregion
@@ -1293,7 +1293,7 @@ namespace FenraTo.Master.ClientMaster
                     loData.UpdatefrontndprefAsync(lcXmlFileName);
                 }
                 myOperation.SetEnable(ButtonType.Save, false);
-                myOperation.SetEnable(ButtonType.OK, true);
+                myOperation.SetEnable(ButtonType.Ok, true);
             }
             catch (Exception loEx)
             {
@@ -1460,7 +1460,7 @@ namespace FenraTo.Master.ClientMaster
                                 // Loaded data enables Save and disables OK until the save
                                 // completes.
                                 myOperation.SetEnable(ButtonType.Save, true);
-                                myOperation.SetEnable(ButtonType.OK, false);
+                                myOperation.SetEnable(ButtonType.Ok, false);
                             }
                         }
                     }

@@ -11,6 +11,7 @@ using FenraTo;
 using FenraTo.CustomControl;
 using Model;
 using FenraTo.LDErrorWriter;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.Master.ClientMaster
 {

@@ -17,6 +17,7 @@ using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
+using ButtonType = AppControls.ButtonType;
 namespace FenraTo.Master.CompanyGroupMaster
 {
     public partial class CompBookTypCreation : BaseControl, IBaseControl

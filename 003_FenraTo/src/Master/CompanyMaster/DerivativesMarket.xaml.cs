@@ -26,6 +26,7 @@ using System.Windows.Media;
 using System.Windows.Input;
 using DevExpress.Data;
 using System.Reflection;
+using ButtonType = AppControls.ButtonType;
 #endregion
 
 namespace FenraTo.Master.CompanyMaster
@@ -723,7 +724,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -757,7 +758,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e)
             {
-                LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -776,7 +777,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e)
             {
-                LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -797,7 +798,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e)
             {
-                LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -963,7 +964,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e)
             {
-                LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1231,7 +1232,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e1)
             {
-                LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1248,7 +1249,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e1)
             {
-                LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1264,7 +1265,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e1)
             {
-                LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1331,7 +1332,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e1)
             {
-                LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1371,7 +1372,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e)
             {
-                LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1553,7 +1554,7 @@ namespace FenraTo.Master.CompanyMaster
                 }
             catch (Exception eE)
             {
-                LDErrorWriter.WriteToErrorLog(eE.Message, eE.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(eE.Message, eE.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         private void UDSSelect_RadioButtonChecked(object sender, EventArgs e)
@@ -1575,7 +1576,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void mClient_SearchDerivativeMarketCompleted(object sender, SearchDerivativeMarketCompletedEventArgs eE)
@@ -1637,7 +1638,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e1)
             {
-                LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void UDSSelect_SearchDone(bool completedWork)
@@ -1705,7 +1706,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e1)
             {
-                LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1720,7 +1721,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e1)
             {
-                LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1751,7 +1752,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception eE)
             {
-                LDErrorWriter.WriteToErrorLog(eE.Message, eE.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(eE.Message, eE.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -2014,7 +2015,7 @@ namespace FenraTo.Master.CompanyMaster
             }
             catch (Exception e1)
             {
-                LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e1.Message, e1.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 

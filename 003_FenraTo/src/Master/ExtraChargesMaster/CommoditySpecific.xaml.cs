@@ -1025,7 +1025,7 @@ namespace FenraTo.Master.ExtraChargesMaster
                 }
             }
         }
-        private void GrConCommSpecific_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConCommSpecific_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;

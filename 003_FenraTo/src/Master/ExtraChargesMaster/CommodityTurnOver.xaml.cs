@@ -667,7 +667,7 @@ namespace FenraTo.Master.ExtraChargesMaster
                 mClientSearch.Hide();
               }
           }
-         private void GrConCommTurnOver_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+         private void GrConCommTurnOver_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
           {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;

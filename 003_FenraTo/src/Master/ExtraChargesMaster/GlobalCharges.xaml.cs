@@ -366,7 +366,7 @@ namespace FenraTo.Master.ExtraChargesMaster
             if ((ctxtchargedesc.Text == null) || (string.IsNullOrWhiteSpace(ctxtchargedesc.Text)))
             {
                 Errmsg = AppControls.MessageHelper.Show("Charges Description cannot be left empty");
-                if (AppControls.ErrorWindow.Result.OK == Errmsg)
+                if (AppControls.ErrorWindow.Result.Ok == Errmsg)
                 {
                     ctxtchargedesc.Focus();
                     // A failed header check clears the rate grid, so the user must re-enter the
@@ -378,7 +378,7 @@ namespace FenraTo.Master.ExtraChargesMaster
             else if ((ctxtchargecode.Text == null) || (string.IsNullOrWhiteSpace(ctxtchargecode.Text)))
             {
                 Errmsg = AppControls.MessageHelper.Show("Charges Code cannot be left empty");
-                if (AppControls.ErrorWindow.Result.OK == Errmsg)
+                if (AppControls.ErrorWindow.Result.Ok == Errmsg)
                 {
                     ctxtchargecode.Focus();
                     grConGlobalCharges.ItemsSource = null;
@@ -806,7 +806,7 @@ namespace FenraTo.Master.ExtraChargesMaster
                 if (e.Result == null)
                 {
                     AppControls.ErrorWindow.Result Errmsg = AppControls.MessageHelper.Show("Record " + CurrCRUDState.ToString() + " Successfully");
-                    if (Errmsg == AppControls.ErrorWindow.Result.OK)
+                    if (Errmsg == AppControls.ErrorWindow.Result.Ok)
                     {
                         if (CurrCRUDState.ToString() == "Inserted")
                         {

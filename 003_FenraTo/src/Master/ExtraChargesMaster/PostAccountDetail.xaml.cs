@@ -30,6 +30,7 @@ using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraPrinting.Drawing;
 using FenraTo.ServiceReference1;
+using ButtonType = AppControls.ButtonType;
 namespace FenraTo.Master.ExtraChargesMaster
 {
     public partial class PostAccountDetail : BaseControl, IBaseControl

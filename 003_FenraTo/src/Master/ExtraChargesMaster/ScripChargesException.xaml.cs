@@ -1319,7 +1319,7 @@ namespace FenraTo.Master.ExtraChargesMaster
             else
             {
                 ErrorWindow.Result result = MessageHelper.Show("Record " + CurrCRUDState.ToString() + " Successfully");
-                if (result == ErrorWindow.Result.ok)
+                if (result == ErrorWindow.Result.Ok)
                 {
                     if (CurrCRUDState.ToString() == "Deleted")
                     {

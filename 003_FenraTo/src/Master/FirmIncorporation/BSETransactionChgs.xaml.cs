@@ -709,7 +709,7 @@ namespace FenraTo.Master.FirmIncorporation
 
         #region OtherFunctionality
 
-        private void GrConOpWrBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConOpWrBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;

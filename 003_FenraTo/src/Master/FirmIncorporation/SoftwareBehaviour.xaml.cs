@@ -165,7 +165,7 @@ namespace FenraTo.Master.FirmIncorporation
                     ErrorWindow.Result odj = MessageHelper.Show("Firm Behaviour Setup Parameters saved.", "Save");
                     // The screen reloads from the server only if the confirmation is acknowledged
                     // with OK, so the form then shows what was actually stored.
-                    if (odj == ErrorWindow.Result.OK)
+                    if (odj == ErrorWindow.Result.Ok)
                         FillRecords("Normal");
                 }
             }

@@ -38,7 +38,7 @@ namespace FenraTo.Master.FirmIncorporation
         private string OptType = string.Empty;
         private ModMarginMoneySC loRow = null;
         private List<getCityStateLookupSC> _cityper = new List<getCityStateLookupSC>();
-        private App app = (App)System.Windows.Application.Current;
+        private FenraTo.App app = (FenraTo.App)System.Windows.Application.Current;
         private AddonServiceClient _AddonProxy = null;
         private string lcFinQRCd = string.Empty;
         private SaveFileDialog objSFD = null;
@@ -113,7 +113,7 @@ namespace FenraTo.Master.FirmIncorporation
             {
                 ActControl.ShowSave = false;
                 gcOptionCharges.Visible = gcExAssCharges.Visible = gcOfferForSale.Visible = gcTakeOver.Visible = true;
-                if (((App)System.Windows.Application.Current).lcLicVal != "WELTEZA-000001")
+                if (((FenraTo.App)System.Windows.Application.Current).lcLicVal != "WELTEZA-000001")
                     grConStateWiseStamp.Columns.Remove(colAppGST);
             }
             if (OptType == "brFirmIncorp1482")
@@ -227,7 +227,7 @@ namespace FenraTo.Master.FirmIncorporation
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -559,7 +559,7 @@ namespace FenraTo.Master.FirmIncorporation
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -834,7 +834,7 @@ namespace FenraTo.Master.FirmIncorporation
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -853,7 +853,7 @@ namespace FenraTo.Master.FirmIncorporation
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -909,7 +909,7 @@ namespace FenraTo.Master.FirmIncorporation
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion

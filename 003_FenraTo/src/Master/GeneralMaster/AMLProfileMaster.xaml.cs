@@ -195,7 +195,7 @@ namespace FenraTo.Master.GeneralMaster
                 {
                     ErrorWindow.Result result = MessageHelper.Show("Record " + CurrCRUDState + " Successfully",
                         "Record");
-                    if (result == ErrorWindow.Result.OK)
+                    if (result == ErrorWindow.Result.Ok)
                     {
                         Dispatcher.BeginInvoke(() => { ctxtAMLProfileCode.Focus(); }
                         );

@@ -1064,7 +1064,7 @@ namespace FenraTo.Master.GeneralMaster
                 IsLoading = false;
                 var reason = MessageHelper.Show("Record " + CurrCRUDState + " Successfully", CurrCRUDState == "Updated" ? "Update" : "Insert", MsgBoxBtnType.Ok);
 
-                if (reason == ErrorWindow.Result.OK && CurrCRUDState == "Inserted")
+                if (reason == ErrorWindow.Result.Ok && CurrCRUDState == "Inserted")
                     MyExtendedMethods.BeginInvoke(Dispatcher, new Action(() => { ctxtPledgeCode.Focus(); }));
 
                 EnableDisableControls(true);

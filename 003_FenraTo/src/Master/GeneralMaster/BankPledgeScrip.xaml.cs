@@ -77,8 +77,8 @@ namespace FenraTo.Master.GeneralMaster
             ShortCutBind();
             Actionfunction();
             // Save and Print start disabled. They are enabled only after a successful load.
-            btnBasic.EnableButton(ButtonType.save, false);
-            btnBasic.EnableButton(ButtonType.print, false);
+            btnBasic.EnableButton(ButtonType.Save, false);
+            btnBasic.EnableButton(ButtonType.Print, false);
             // This option type selects POA mode: the DP account and date selectors are shown, and
             // saving is gated by the role check. Any other value selects bank mode, which uses the
             // pledge code lookup.
@@ -125,7 +125,7 @@ namespace FenraTo.Master.GeneralMaster
                 // The first element of the role result decides whether Save is allowed. It is kept
                 // in lOptionEnable so a later load can reapply it without asking the server again.
                 lOptionEnable = Convert.ToBoolean(e.Result[0]);
-                btnBasic.EnableButton(ButtonType.save, Convert.ToBoolean(e.Result[0]));
+                btnBasic.EnableButton(ButtonType.Save, Convert.ToBoolean(e.Result[0]));
 
 
             }
@@ -238,8 +238,8 @@ namespace FenraTo.Master.GeneralMaster
                 }
                  // In POA mode, Save stays enabled only if the role check allowed it. In bank mode
                  // a successful load always enables Save.
-                 this.btnBasic.EnableButton(ButtonType.save, lcOptionType == "brGeneralMas2882" ? lOptionEnable : true);
-                this.btnBasic.EnableButton(ButtonType.print, true);
+                 this.btnBasic.EnableButton(ButtonType.Save, lcOptionType == "brGeneralMas2882" ? lOptionEnable : true);
+                this.btnBasic.EnableButton(ButtonType.Print, true);
             }
         }
 
@@ -521,8 +521,8 @@ namespace FenraTo.Master.GeneralMaster
                     grConHoldingSt.Columns["NELIGIBLE"].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                     grConHoldingSt.Columns["NELIGIBLE"].EditSettings.DisplayFormat = "n1";
                 }
-                this.btnBasic.EnableButton(ButtonType.save, true);
-                this.btnBasic.EnableButton(ButtonType.print, true);
+                this.btnBasic.EnableButton(ButtonType.Save, true);
+                this.btnBasic.EnableButton(ButtonType.Print, true);
             }
         }
 

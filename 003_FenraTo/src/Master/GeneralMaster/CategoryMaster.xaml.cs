@@ -16,6 +16,7 @@ using System.Windows.Input;
 using FenraTo.LDErrorWriter;
 using FenraTo.AddonProxy;
 using FenraTo.MasterProxy;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.Master.GeneralMaster
 {

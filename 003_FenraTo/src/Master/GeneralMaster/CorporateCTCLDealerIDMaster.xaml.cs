@@ -527,7 +527,7 @@ namespace FenraTo.Master.GeneralMaster
                 if (e.Result == null)
                 {
                     ErrorWindow.Result res = AppControls.MessageHelper.Show("Record " + CurrCRUDState.ToString() + " Successfully", "Record", "");
-                    if (res == ErrorWindow.Result.OK)
+                    if (res == ErrorWindow.Result.Ok)
                     {
                         Dispatcher.BeginInvoke(new Action(() => ccboGroupCode.Focus()));
 

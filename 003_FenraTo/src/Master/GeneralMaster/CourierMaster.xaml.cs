@@ -787,7 +787,7 @@ namespace FenraTo.Master.GeneralMaster
                     IsReadOnlyControls(true, "MyControl");
                     // Role buttons are reapplied with the RolesDet from the last read, since the
                     // delete response brings no new roles.
-                    Master.GeneralMaster.Helper.RoleButton(crud, RolesDet);
+                    FenraTo.Helper.RoleButton(crud, RolesDet);
                 }
                 else
                 {
@@ -850,7 +850,7 @@ namespace FenraTo.Master.GeneralMaster
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<getCourierMaster>>(e.Result, out lo_CourierList, true, "", ""))
             {
                 RolesDet = e.RoleButton;
-                Master.GeneralMaster.Helper.RoleButton(crud, RolesDet);
+                FenraTo.Helper.RoleButton(crud, RolesDet);
 
                 if (lo_CourierList.Count > 0)
                 {

@@ -880,7 +880,7 @@ namespace FenraTo.Master.GeneralMaster
                 mContainer = null;
                 if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out mContainer, true))
                 {
-                    this.Helper.RoleButton(btnBasic, e.RoleButton);
+                    FenraTo.Helper.RoleButton(btnBasic, e.RoleButton);
                     _Firmname = DeCompressor.Execute<List<GetFirmMaster>>(mContainer[1].ListItem);
 
                     if (Convert.ToString(e.UserState) == "SearchWindow")

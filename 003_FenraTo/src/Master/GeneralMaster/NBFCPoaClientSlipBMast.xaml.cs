@@ -473,7 +473,7 @@ namespace FenraTo.Master.GeneralMaster
         {
             if ((AddEditFlag == 1 || AddEditFlag == 2) && ntxtBooknumber.Value <= 0)
             {
-                ErrorWindow.Result Ret = MessageHelper.Show("Book Number has to be greater than Zero", "Book Cheque Number Problem", MsgBoxBtnType.OK);
+                ErrorWindow.Result Ret = MessageHelper.Show("Book Number has to be greater than Zero", "Book Cheque Number Problem", MsgBoxBtnType.Ok);
                 MyExtendedMethods.BeginInvoke(this.Dispatcher, new Action(() => { ntxtBooknumber.Focus(); }));
             }
         }
@@ -482,7 +482,7 @@ namespace FenraTo.Master.GeneralMaster
         {
             if ((AddEditFlag == 1 || AddEditFlag == 2) && ntxtStartchq.Value <= 0)
             {
-                ErrorWindow.Result Ret = MessageHelper.Show("Start Cheque Number has to be greater than Zero", "Start Cheque Number Problem", MsgBoxBtnType.OK);
+                ErrorWindow.Result Ret = MessageHelper.Show("Start Cheque Number has to be greater than Zero", "Start Cheque Number Problem", MsgBoxBtnType.Ok);
                 MyExtendedMethods.BeginInvoke(this.Dispatcher, new Action(() => { ntxtStartchq.Focus(); }));
             }
         }
@@ -491,7 +491,7 @@ namespace FenraTo.Master.GeneralMaster
         {
             if ((AddEditFlag == 1 || AddEditFlag == 2) && ntxtEndcheque.Value <= 0)
             {
-                ErrorWindow.Result Ret = MessageHelper.Show("End Cheque Number has to be greater than Zero", "End Cheque Number Problem", MsgBoxBtnType.OK);
+                ErrorWindow.Result Ret = MessageHelper.Show("End Cheque Number has to be greater than Zero", "End Cheque Number Problem", MsgBoxBtnType.Ok);
                 MyExtendedMethods.BeginInvoke(this.Dispatcher, new Action(() => { ntxtEndcheque.Focus(); }));
             }
         }

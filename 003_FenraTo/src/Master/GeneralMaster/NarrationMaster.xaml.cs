@@ -1036,7 +1036,7 @@ namespace FenraTo.Master.GeneralMaster
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1076,7 +1076,7 @@ namespace FenraTo.Master.GeneralMaster
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1130,7 +1130,7 @@ namespace FenraTo.Master.GeneralMaster
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void mProcMaster_ExProcNarrtionMastCompleted(object sender, ExProcNarrtionMastCompletedEventArgs e)
@@ -1173,7 +1173,7 @@ namespace FenraTo.Master.GeneralMaster
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
 
         }
@@ -1220,7 +1220,7 @@ namespace FenraTo.Master.GeneralMaster
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion

@@ -604,7 +604,7 @@ namespace FenraTo.Master.GeneralMaster
                 // show "Insert".
                 ErrorWindow.Result dialog = MessageHelper.Show(s.Result, CurrCRUDState == "Updated" ? "Update" : "Insert", MsgBoxBtnType.Ok);
 
-                if (dialog == ErrorWindow.Result.OK && CurrCRUDState == "Inserted")
+                if (dialog == ErrorWindow.Result.Ok && CurrCRUDState == "Inserted")
                 {
                     Dispatcher.BeginInvoke(() =>
                     {

@@ -223,7 +223,7 @@ namespace FenraTo.Master.GeneralMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -247,7 +247,7 @@ namespace FenraTo.Master.GeneralMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -281,7 +281,7 @@ namespace FenraTo.Master.GeneralMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -327,7 +327,7 @@ namespace FenraTo.Master.GeneralMaster
             }
             catch (Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);             
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);             
             }
         }
 
@@ -468,7 +468,7 @@ namespace FenraTo.Master.GeneralMaster
             }
             catch(Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }            
         }
 
@@ -497,7 +497,7 @@ namespace FenraTo.Master.GeneralMaster
             }
             catch(Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 
@@ -524,7 +524,7 @@ namespace FenraTo.Master.GeneralMaster
             }
             catch(Exception ex)
             {
-                EvnoNia.EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
 

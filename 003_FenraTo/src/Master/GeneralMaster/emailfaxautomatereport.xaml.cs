@@ -112,9 +112,9 @@ namespace FenraTo.Master.GeneralMaster
                     List<ListContainer> TValue = null;
                     // Both checks must pass: ErrorHandle on the call error, then Execute unpacking
                     // the result into TValue. Only then is the first container's ListItem read.
-                    if (TalteTra.DeCompressor.ErrorHandle(e.Error, "") && TalteTra.DeCompressor.Execute(e.Result, out TValue))
+                    if (FenraTo.DeCompressor.ErrorHandle(e.Error, "") && FenraTo.DeCompressor.Execute(e.Result, out TValue))
                     {
-                        _EmailAutomate = TalteTra.DeCompressor.Execute<List<EmailFaxAutomateSC>>(TValue[0].ListItem, "");
+                        _EmailAutomate = FenraTo.DeCompressor.Execute<List<EmailFaxAutomateSC>>(TValue[0].ListItem, "");
 
                         if (Convert.ToString(e.UserState) == "SearchWindow")
                         {
@@ -142,7 +142,7 @@ namespace FenraTo.Master.GeneralMaster
                 {
                     if (e.Result != null)
                     {
-                        if (TalteTra.DeCompressor.ErrorHandle(e.Error, ""))
+                        if (FenraTo.DeCompressor.ErrorHandle(e.Error, ""))
                         {
                             // Output index 0 is sent to PrintData with mode 1, index 1 with mode
                             // 2, and index 3 with mode 4. Index 2 (Window Preview) makes no
@@ -190,7 +190,7 @@ namespace FenraTo.Master.GeneralMaster
                 {
                     if (e.Result != null)
                     {
-                        if (TalteTra.DeCompressor.ErrorHandle(e.Error, ""))
+                        if (FenraTo.DeCompressor.ErrorHandle(e.Error, ""))
                         {
                             string cxmlfil = e.p_OutputType;
                             var fMain = new ReportPreviewModel

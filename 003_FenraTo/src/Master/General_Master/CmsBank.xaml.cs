@@ -16,6 +16,7 @@ using FenraTo.MainReportProxy;
 using FenraTo.MasterProxy;
 using FenraTo.ReportProgressDuplexProxy;
 using Model;
+using ButtonType = AppControls.ButtonType;
 
 #endregion
 namespace FenraTo.Master.General_Master
@@ -512,7 +513,7 @@ namespace FenraTo.Master.General_Master
         private void DownloadEngine_DownloadFileCompleted(string DownloadFile)
         {
             IsLoading = false;
-            var lnResult = MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.OKOpen);
+            var lnResult = MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.OkOpen);
             if (lnResult == ErrorWindow.Result.Open)
                 DeCompressor.UnZipFileOpen(DownloadFile);
         }

@@ -409,7 +409,7 @@ namespace FenraTo.Master.General_Master
         private SqOffCtclTerminalParam Assign()
         {
             SqOffParam = new SqOffCtclTerminalParam();
-            SqOffParam.icfirmnumber = this.CurrentCompany.Firmnumber;
+            SqOffParam.icfirmnumber = FenraTo.CurrentCompany.Firmnumber;
             SqOffParam.icexchange = ccboExch.Text;
             // The first letter of CurrCRUDState ("I", "U" or "D") becomes the action code sent to
             // the service. On an update, both the original terminal id and the new one are sent so

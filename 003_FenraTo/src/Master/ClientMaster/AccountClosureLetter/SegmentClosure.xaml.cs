@@ -26,6 +26,7 @@ using DevExpress.XtraReports.UI;
 using FenraTo.CustomControl;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraRichEdit.API.Native;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.Master.ClientMaster.AccountClosureLetter
 {

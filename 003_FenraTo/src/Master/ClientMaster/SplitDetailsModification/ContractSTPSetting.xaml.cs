@@ -696,48 +696,48 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             try
             {
-                List<tblld> grContDel = new List<tblld>();
-                grContDel.Add(new tblld
+                List<Model.tblld> grContDel = new List<Model.tblld>();
+                grContDel.Add(new Model.tblld
                 {
                     Str1 = " ",
                 });
-                grContDel.Add(new tblld
+                grContDel.Add(new Model.tblld
                 {
                     Str1 = "Reception",
                 });
-                grContDel.Add(new tblld
+                grContDel.Add(new Model.tblld
                 {
                     Str1 = "Courier",
                 });
-                grContDel.Add(new tblld
+                grContDel.Add(new Model.tblld
                 {
                     Str1 = "Hand Delivery",
                 });
-                grContDel.Add(new tblld
+                grContDel.Add(new Model.tblld
                 {
                     Str1 = "Postal",
                 });
-                grContDel.Add(new tblld
+                grContDel.Add(new Model.tblld
                 {
                     Str1 = "BTD",
                 });
                 cbocontractdel.DisplayMember = "Str1";
                 cbocontractdel.ValueMember = "Str1";
                 cbocontractdel.ItemsSource = grContDel;
-                List<tblld> grstp = new List<tblld>();
-                grstp.Add(new tblld
+                List<Model.tblld> grstp = new List<Model.tblld>();
+                grstp.Add(new Model.tblld
                 {
                     Str1 = " ",
                 });
-                grstp.Add(new tblld
+                grstp.Add(new Model.tblld
                 {
                     Str1 = "FTIL",
                 });
-                grstp.Add(new tblld
+                grstp.Add(new Model.tblld
                 {
                     Str1 = "NSDL",
                 });
-                grstp.Add(new tblld
+                grstp.Add(new Model.tblld
                 {
                     Str1 = "NSE.IT",
                 });

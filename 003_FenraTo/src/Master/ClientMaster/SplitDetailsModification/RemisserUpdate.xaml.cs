@@ -244,7 +244,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             }
             catch (Exception LoExce)
             {
-                LDErrorWriter.WriteToErrorLog(LoExce.Message, LoExce.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(LoExce.Message, LoExce.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void CrudNavigation()
@@ -408,6 +408,35 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             // CurrCRUDState is sent with the request. It is "Updated" after Edit and "Cancel"
             // after Cancel, and it starts empty if neither has run.
             this._MasterProxy.GetSubBrokVariationAsync(this.Assign(), Convert.ToString(this.CurrCRUDState));
+        }
+
+        private void Text_Validate(object sender, DevExpress.Xpf.Editors.ValidationEventArgs e)
+        {
+            Control c = (Control)sender;
+            DevExpress.Xpf.Editors.TextEdit test = (DevExpress.Xpf.Editors.TextEdit)c;
+
+            if (e.Value != null)
+            {
+                if (!string.IsNullOrWhiteSpace(e.Value.ToString()))
+                {
+                    double val = Convert.ToDouble(e.Value);
+                    // The limit is inclusive. A value of exactly 100 passes, while 100.01 shows
+                    // the warning.
+                    if (val > 100)
+                    {
+                        // validstring is shared by every rate field. After one value over 100, the
+                        // warning is not repeated until some field validates at 100 or less. While
+                        // it is false, the jobbing LostFocus defaulting is also skipped.
+                        if (validstring)
+                        {
+                            AppControls.MessageHelper.Show("Sub Brokerage cannot bt Greater than 100%", "Message Box", test);
+
+                            validstring = false;
+                        }
+                    }
+                    else validstring = true;
+                }
+            }
         }
 
         public string GetTitle()

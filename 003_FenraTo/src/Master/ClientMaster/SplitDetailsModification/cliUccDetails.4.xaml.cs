@@ -261,7 +261,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                         loWebSrv.GetUccUpdateAsync(Assign(), Convert.ToString(this.CurrCRUDState));
                     }
                 }
-                catch (Exception ex) { this.IsLoading = false; LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name); }
+                catch (Exception ex) { this.IsLoading = false; FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name); }
             
         }
 
@@ -364,7 +364,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 COLUMN_VIEWABLE = "Y|N|N|N|N|N|N|N";
                 grdColumnGenerate.Generate(COLUMN_CAPTION, COLUMN_FIELDNAME, COLUMN_SORTING, COLUMN_WIDTH, COLUMN_TYPE, COLUMN_VIEWABLE, gcSearch.GridControl, "", false, "", "");
             }
-            catch (Exception ex) { LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name); }
+            catch (Exception ex) { FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name); }
         }
 	}
 }

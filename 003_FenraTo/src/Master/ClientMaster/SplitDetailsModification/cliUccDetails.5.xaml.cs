@@ -362,7 +362,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 // Logs the message, stack trace and this method's name, then returns without
                 // rethrowing. The caller gets no signal of failure and may carry on in edit mode
                 // while some fields are still locked.
-                EvnoNia.EvnoNia.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
 
         }

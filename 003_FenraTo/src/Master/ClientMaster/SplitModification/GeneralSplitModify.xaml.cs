@@ -711,7 +711,7 @@ namespace FenraTo.Master.ClientMaster.SplitModification
                     {
                         result = MessageHelper.Show("Record " + CurrCRUDState + " Successfully");
                         crud.SetEnable(ButtonType.Info, true);
-                        if (result == ErrorWindow.Result.OK)
+                        if (result == ErrorWindow.Result.Ok)
                         {
 
                             // The form returns to read-only lookup state only after an update is
@@ -1032,7 +1032,7 @@ namespace FenraTo.Master.ClientMaster.SplitModification
             }
         }
 
-        private void grVWRefMaster_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void grVWRefMaster_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             // Pressing Enter on the name column of a valid row starts a new row, subject to the
             // twenty-row cap.

@@ -69,7 +69,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -103,7 +103,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -122,7 +122,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -172,7 +172,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -320,7 +320,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -532,7 +532,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -554,7 +554,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -578,7 +578,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         public bool Validations()
@@ -636,7 +636,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -669,7 +669,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -746,7 +746,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -782,7 +782,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -807,7 +807,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>

@@ -17,7 +17,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
 
     public partial class LDBasicDataI : BaseControl, IBaseControl
     {
-        App app = (App)Application.Current;
+        FenraTo.App app = (FenraTo.App)Application.Current;
         public string lc_Mode = string.Empty;
         public LDBasicDataI()
         {

@@ -16,7 +16,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
 
     public partial class LDGeneralOptionI : BaseControl, IBaseControl
     {
-        private App app = (App)System.Windows.Application.Current;
+        private FenraTo.App app = (FenraTo.App)System.Windows.Application.Current;
         public string lc_Mode = string.Empty;
 
         public LDGeneralOptionI()
@@ -48,7 +48,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
             {
                 // Failures are logged and swallowed, so the screen still opens, possibly without
                 // its grid columns or data.
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -125,7 +125,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -168,7 +168,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
             
         }
@@ -219,7 +219,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -258,7 +258,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         
@@ -388,7 +388,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         #region IBaseControl Members
