@@ -105,6 +105,7 @@ namespace FenraTo.Master.ClientMaster.AccountClosureLetter
       private List<Model.tblld> Ecode = null;
       private List<Model.tblld> Ecode1 = null;
       private getClientlisttable loRange = null;
+      private DevExpress.Xpf.RichEdit.RichEditControlProvider richEditControlProvider = null;
 
       DevExpress.XtraRichEdit.RichEditDocumentServer result1 = null;
       DevExpress.XtraRichEdit.RichEditDocumentServer result = null;
@@ -130,6 +131,7 @@ namespace FenraTo.Master.ClientMaster.AccountClosureLetter
           else
           TabHeader = "Client Closure Confirmation Letter";
           InitializeComponent();
+          richEditControlProvider = (DevExpress.Xpf.RichEdit.RichEditControlProvider)Resources["richEditControlProvider"];
           OptionName = OptionType;
           _CurrActionControl = navCrud;
           FillExchange();
