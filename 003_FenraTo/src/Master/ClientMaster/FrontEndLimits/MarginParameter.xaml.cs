@@ -2,6 +2,7 @@ using System;
 using System.Windows;
 using System.Windows.Controls;
 using DevExpress.Xpf.Editors;
+using DevExpress.Xpf.Editors.Validation;
 using Model;
 
 namespace FenraTo.Master.ClientMaster.FrontEndLimits
