@@ -179,7 +179,7 @@ namespace FenraTo.ClientMaster
                 _CheckCancel._CancelFlag = false;
                 // Cleared so a PAN detail kept from a previous client is not carried into this
                 // one.
-                FenraTo.ClientMaster.clsGlobal.Clientcode.PanDetail = string.Empty;
+                FenraTo.ClientMaster.Clientcode.PanDetail = string.Empty;
                 _ClientInformation.AddClick(CurrCRUDState.ToString());
                 _ClientInformation.ClientInformationContext.IsReadOnly = false;
                 ClientInformationContext.IsReadOnly = false;

@@ -446,7 +446,7 @@ namespace FenraTo.ClientMaster
                 // been bound. An exception part-way through leaves the screen still loading and
                 // these buttons unchanged.
                 IsLoading = false;
-                CRUD.SetEnable(ButtonType.Print | ButtonType.Edit | ButtonType.Delete);
+                CRUD.SetEnable(ButtonType.Print | ButtonType.Edit | ButtonType.Delete, true);
             }
             else
             {
