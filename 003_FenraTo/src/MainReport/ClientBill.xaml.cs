@@ -11,7 +11,6 @@ using System.Windows.Media.Animation;
 using System.ServiceModel;
 using Model;
 using FenraTo.Common;
-using LDMain.Enumerators;
 using FenraTo.LDErrorWriter;
 using AppControls;
 using System.Xml.Linq;
@@ -20,12 +19,10 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Grid.LookUp;
 using DevExpress.Xpf.Core;
 using FenraTo.QueryDataProxy;
-using FenraTo.QuanevoData.ClientwiseDetails.Transactions;
 using FenraTo.ReportDataProxy;
 using System.IO;
 using System.IO.Compression;
 using FenraTo.ReportProgressDuplexProxy;
-using LDMain.Utilities;
 using FenraTo.CustomControl;
 using FenraTo.MainReportProxy;
 using FenraTo.AddonProxy;
@@ -34,13 +31,12 @@ using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Printing;
 using DevExpress.XtraPrintingLinks;
 using System.Timers;
-using LDMain.ReportExcel;
 using DevExpress.Xpf.Ribbon.Customization;
 using DevExpress.XtraPrinting.Drawing;
 using System.ComponentModel;
 using System.Reflection;
 using DevExpress.XtraPrinting.BarCode;
-using LDAddon.bll;
+using FenraTo.QuanevoData.ClientwiseDetails.Transactions;
 
 namespace FenraTo.MainReport
 {
@@ -906,7 +902,7 @@ namespace FenraTo.MainReport
                     }
                 }
 
-                objClient.getBillsummaryInformationCompleted += new EventHandler<getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
+                objClient.getBillsummaryInformationCompleted += new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
                 objClient.getBillsummaryInformationAsync(tnTotalCount, lcDateRange, tnCallFrom, lcCallFrom, tnTreatasfamily, tnEndVallan, tcOOwncode, lddStarttransdate, lddEndtransdate, OptionType, "Grid");
 
                 //END
@@ -2173,7 +2169,7 @@ namespace FenraTo.MainReport
                 lddStarttransdate = DateTime.ParseExact(Helper.year4Dig(dtTransaction.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                 lddEndtransdate = DateTime.ParseExact(Helper.year4Dig(dtTransaction.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
 
-                objClient.getBillsummaryInformationCompleted += new EventHandler<getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
+                objClient.getBillsummaryInformationCompleted += new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
                 objClient.getBillsummaryInformationAsync(tnTotalCount, lcDateRange, tnCallFrom, lcCallFrom, tnTreatasfamily, tnEndVallan, tcOOwncode, lddStarttransdate, lddEndtransdate, OptionType, "Grid");
 
                 //END
@@ -2199,14 +2195,14 @@ namespace FenraTo.MainReport
             }
         }
 
-        void objClient_getBillsummaryInformationCompleted(object sender, getBillsummaryInformationCompletedEventArgs e)
+        void objClient_getBillsummaryInformationCompleted(object sender, FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs e)
         {
             try
             {
                 txtAccCode.IsReadOnly = false;
                 txtAccCode.IsEnabled = true; 
 
-                objClient.getBillsummaryInformationCompleted -= new EventHandler<getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
+                objClient.getBillsummaryInformationCompleted -= new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
                 _listBillSum = new List<CashTransactionSegSC>();
 
                 if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<CashTransactionSegSC>>(e.Result, out _listBillSum, true, "", ""))
@@ -2603,7 +2599,7 @@ namespace FenraTo.MainReport
             {
                 objClient.getCashSegmentCumulCompleted -= new EventHandler<getCashSegmentCumulCompletedEventArgs>(objClient_getCashSegmentCumulCompleted);
                 objClient.getCashSegClientListCompleted -= new EventHandler<getCashSegClientListCompletedEventArgs>(objClient_getCashSegClientListCompleted);
-                objClient.getBillsummaryInformationCompleted -= new EventHandler<getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
+                objClient.getBillsummaryInformationCompleted -= new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
                 objClient.getTransactionsCompleted -= new EventHandler<getTransactionsCompletedEventArgs>(objClient_getTransactionsCompleted);
                 objClient.Abort();
                 objClient = null;
@@ -2619,7 +2615,7 @@ namespace FenraTo.MainReport
             if (objClient != null)
             {
                 objClient.getCashSegClientListCompleted -= new EventHandler<getCashSegClientListCompletedEventArgs>(objClient_getCashSegClientListCompleted);
-                objClient.getBillsummaryInformationCompleted -= new EventHandler<getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
+                objClient.getBillsummaryInformationCompleted -= new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objClient_getBillsummaryInformationCompleted);
                 objClient.getCashSegClientListCompleted -= new EventHandler<getCashSegClientListCompletedEventArgs>(objClient_getCashSegClientListCompleted);
                 objClient.getCashSegmentCumulCompleted -= new EventHandler<getCashSegmentCumulCompletedEventArgs>(objClient_getCashSegmentCumulCompleted);
                 objClient.Abort();

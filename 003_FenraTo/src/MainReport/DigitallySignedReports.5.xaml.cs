@@ -10,14 +10,12 @@ using System.Windows.Ink;
 using System.Windows.Media.Animation;
 using System.Windows.Shapes;
 using AppControls;
-using LD.UK.ClientManager.Utility.Helpers;
 using FenraTo.MainReportProxy;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.ReportProgressDuplexProxy;
 using Model;
 using Serialization;
-using Utilities;
 using Microsoft.VisualBasic.FileIO;
 using System.Collections.Generic;
 using Microsoft.Win32;
@@ -28,11 +26,9 @@ using DevExpress.XtraPrinting;
 using FenraTo.ReportDataProxy;
 using FenraTo.ReportProgressDuplexProxy;
 using Model;
-using LD.UK.ClientManager.Utility.Helpers;
 using System.Security;
 using Path = System.IO.Path;
 using FenraTo.QueryDataProxy;
-using Utilities;
 using FenraTo.MainReportProxy;
 using System.Windows.Threading;
 using ICSharpCode.SharpZipLib.Zip;
@@ -423,7 +419,7 @@ namespace FenraTo.MainReport
 
                 digital.AddReportsData(mlistDematHoldings, listreport[3].ReportCode, listreport[3].ReportName);
                 _loReportProgressServiceClient = ServiceFactory.CreateReportProgressServiceClient();
-                _loReportProgressServiceClient.getWindowRptdemattransCompleted += new EventHandler<getWindowRptdemattransCompletedEventArgs>(_loReportProgressServiceClient_getWindowRptdemattransCompleted);
+                _loReportProgressServiceClient.getWindowRptdemattransCompleted += new EventHandler<FenraTo.ReportProgressDuplexProxy.getWindowRptdemattransCompletedEventArgs>(_loReportProgressServiceClient_getWindowRptdemattransCompleted);
                 // The three output-type values come from the export result and are passed on in
                 // order; there must be at least three.
                 _loReportProgressServiceClient.getWindowRptdemattransAsync("All", fromdt, todt, dematconfstatmnt, e.p_OutputType[0], e.p_OutputType[1], e.p_OutputType[2], false);
@@ -485,7 +481,7 @@ namespace FenraTo.MainReport
             // Index 3 stands for demat holdings in both listreport and pdfStatuslist.
             digital.UpdateData(lstReports, listreport[3].ReportCode);
         }
-        private void _loReportProgressServiceClient_getWindowRptdemattransCompleted(object sender, getWindowRptdemattransCompletedEventArgs e)
+        private void _loReportProgressServiceClient_getWindowRptdemattransCompleted(object sender, FenraTo.ReportProgressDuplexProxy.getWindowRptdemattransCompletedEventArgs e)
         {
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error))

@@ -18,14 +18,13 @@ using System.Data;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Validation;
 using Model;
-using mds = FenraTo.MainReports.MainDesignerScreen.Datasets;
 using System.ServiceModel.Description;
-using FenraTo.Common.Custom;
 using DevExpress.Xpf.Accordion;
 using FenraTo.ReportProgressDuplexProxy;
 using FenraTo.CustomControl;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Grid;
+using tblld = Model.tblld;
 
 namespace FenraTo.MainReports
 {
@@ -84,6 +83,7 @@ namespace FenraTo.MainReports
         bool lSearchDone = false;
         bool isZoomWind = false;
         FinancePrint objFinPrint = null;
+        LDSearchWindow frmSearch = null;
         bool lOkClicked = false;
         string tcClientCode = string.Empty;
         bool tlStockexchange = false;

@@ -17,18 +17,13 @@ using DevExpress.XtraReports.UI;
 using System.Reflection;
 using FenraTo.ReportDataProxy;
 using FenraTo.MainReportProxy;
-using LDMain.AppReportingProxy;
 using FenraTo.MainReports;
-using AppControls = AppControls;
-using System.Linq.Dynamic;
 using DevExpress.XtraPrinting;
 using DevExpress.Printing.ExportHelpers;
 using System.Diagnostics;
 using System.IO;
 using Microsoft.Win32;
 using System.Data;
-using System.Data.Linq;
-using LD.Data;
 using DevExpress.Xpf.Docking;
 
 #endregion
@@ -38,7 +33,7 @@ namespace FenraTo.MainReport.PLStatement
     /// <summary>
     /// Interaction logic for PLPeriodicalBalance.xaml
     /// </summary>
-    public partial class PLPeriodicalBalance : AppControls.BaseControl, System.Windows.Markup.IComponentConnector
+    public partial class PLPeriodicalBalance : AppControls.BaseControl
     {
         #region "Private Function"
 

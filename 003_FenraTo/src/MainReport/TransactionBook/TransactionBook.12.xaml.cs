@@ -6,9 +6,7 @@ using System.Windows.Controls;
 using System.Windows.Documents;
 using AppControls;
 using FenraTo.MainReportProxy;
-using BraroNor;
 using Model;
-using Client = AppControls.Client;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Core;
@@ -22,21 +20,8 @@ namespace FenraTo.MainReport.TransactionBook
     /// </summary>
     public partial class TransactionBook : BaseControl, IBaseControl
     {
-        MainReportsServiceClient mClient;
-        DownloadEngine DownloadEngine = null;
-        SaveFileDialog fileDialog = null;
 
-        TextEditSettings txtDouble ;
-        TextEditSettings txtSale1;
-        private List<ModAutoholdsettlSC> _AutoHold;
-        private List<ModAutoIntSettl> _AutoIntSett;
-        private List<ModBreakupSC> _BreakIntSett;
-        private List<ModSubCharStatus> _SubscribCharg;
-        List<ListContainer> mContainer = null;
 
-        string OptionType;
-        string FileName;
-        bool lOptionEnable;
 
         void mClient_getBouncedRecordsPDFCompleted(object sender, getBouncedRecordsPDFCompletedEventArgs e)
         {
