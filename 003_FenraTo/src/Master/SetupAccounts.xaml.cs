@@ -2525,7 +2525,7 @@ namespace FenraTo.Master
             cbPOA.PopupOpened -= new RoutedEventHandler(Control_PopupOpened);
 
             ctxtIFSCCode.LostFocus -= new RoutedEventHandler(ctxtIFSCCode_LostFocus);
-            grVwSetupAccounts.PreviewKeyPressed -= new EventHandler<PreviewKeyPressedArgs>(GrConSetupAccounts_PreviewKeyDown);
+            grVwSetupAccounts.PreviewKeyPressed -= new EventHandler<AppControls.PreviewKeyPressedArgs>(GrConSetupAccounts_PreviewKeyDown);
             grVwSetupAccounts.HiddenEditor -= grVwSetupAccounts_HiddenEditor;
             grVwSetupAccounts.ShowingEditor -= grVwSetupAccounts_ShowingEditor;
 

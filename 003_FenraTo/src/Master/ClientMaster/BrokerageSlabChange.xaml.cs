@@ -376,7 +376,7 @@ namespace FenraTo.Master.ClientMaster
             }
             else
             {
-                OpenFileDialog file = new OpenFileDialog();
+                Microsoft.Win32.OpenFileDialog file = new Microsoft.Win32.OpenFileDialog();
 
                 file.Filter = "(*.*)|*.*";
 
