@@ -47,6 +47,15 @@ namespace BLL
         public Model.clsZipFile getProdForBookType() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class BLLBranchGrpMaster
+    {
+        public BLLBranchGrpMaster(Model.modUser CurrentUserObj) { }
+        public string DelBranchGrp(string tcCtclBrCode, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBranchGrpMaster(string OptionName, ref string[] RoleButtonArrey, ref string lcResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBranchGrpMaster(out System.Collections.Generic.List<string> RoleButton, out string lcResult, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertBrGroup(string tcCtclBrCode, string tcAdminGrpCode, string OptionName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class BLLBreakupAutoDemat
     {
         public BLLBreakupAutoDemat(Model.modUser CurrentUserObj) { }
@@ -66,6 +75,13 @@ namespace BLL
         public string CreateBulkZip(string FilePath) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBulkdealdetails(string lcCashSettleFilter, double lnBulkPerc, string lcMainString, string lcSubstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getExchangeOfDate(System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BLLCTCLIPMaster
+    {
+        public BLLCTCLIPMaster(Model.modUser CurrentUserObj) { }
+        public clsZipFile getCTCLIPMaster(string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveCTCLIPMast(string tcOptionName, string tcAction, string tcIpAddr, string tcBranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLCTCLTerminalBrok
@@ -170,6 +186,13 @@ namespace BLL
         public Model.clsZipFile getExtraChargesDosFile(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcFirmFilter, string ctxtFileName, int tnCopies, int lnOption, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, string lcClientCode, string lcClientName, string OptionType, string tnReportOutput, int tnEntireproduct, string tnProductcode, string tcBookTypeName, string lcReportType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class BLLDalvezoCMView
+    {
+        public BLLDalvezoCMView(Model.modUser CurrentUserObj) { }
+        public clsZipFile getClientDetailView(Model.ModClient client) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientView() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class BLLDalvezoInterface
     {
         public BLLDalvezoInterface(Model.modUser CurrentUserObj) { }
@@ -189,6 +212,13 @@ namespace BLL
         public BLLDefaulterTag(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientdefaulter(System.DateTime dtTrDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string updateDefTag(System.Collections.Generic.List<string> lstDefaulter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BLLDelChk
+    {
+        public BLLDelChk(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile DosDelChkFileCreation(string cZipFileName, string calledFor, int tnCopies, string CompName, string tcOutputFilename, DateTime tcTransactionDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDeliverybrokeragecheck(string tcSettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLDematBal
@@ -248,13 +278,27 @@ namespace BLL
     {
         public BLLFrontEndPreference(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetFrontendTempData() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getInstrumentData() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<clsZipFile> getPreferenceData(string fileName, Model.FEFilterParam oFEFilter, bool applyForAllClient) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertPreferenceDetails(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveData(Model.ModFEPreferenceDetails mTempSetting, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BLLGetTurnOver
+    {
+        public BLLGetTurnOver(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetTurnover(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, string tcFirmFilter, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchFilter, string tcDbfalias, string tcTransactiontype, string OptType, string tcSorting, string tcProductFilter, int tnEntireProduct, int tnIncludeotherincome, int tnTopXnumber, int tnMethodtype, string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getTurnOverDosFile(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, int tnSebiturnover, int tnAdjustrefund, string p_XmlFileName, string ctxtFileName, int tnCopies, int lnOption, string gcTelnoFen, bool gcSetupDate, bool gcSetupTime, string tcFirmFilter, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchFilter, string OptType, string tnReportOutput, string tcProductFilter, int tnEntireProduct, int tnIncludeotherincome, int tnTopXnumber, int tnMethodtype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLGlobalSettings
     {
         public BLLGlobalSettings(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetGlobalSelectionDetails(string selectionCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<clsZipFile> GetMarginDetails(string fileName, string tcPeriodicity, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireFamily, string tcFamilyfilter, int tnEntiredealer, string tcDealerfilter, int tnEntireteam, string tcTeamfilter, int tnEntireintroducer, string tcIntrofilter, int tnEntireRelationship, string tcRelationfilter, int tnEntiresubfamily, string tcSubfamilyfilter, int tnSoftwareprovider, short tnignoreswprovider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetPeriodicity(int ctclSoftwareProvider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertMarginDetails(string fileName, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string QuickSave(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLGlobaloffset
@@ -449,7 +493,12 @@ namespace BLL
     {
         public BLLStateWiseStamp(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getcommodityDet(string tcExch, string tcState, string tcSearchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getDisplayJvInvoicenumber(string tcState, string tcFromDate, string tcToDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getGenerateJvInvoicenumber(string tcState, string tcFromDate, string tcToDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStatelookup() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getStateWiseStamp(string ExchCode, string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertUpdateComDet(System.Collections.Generic.List<Model.StateWiseStampSC> lstDetails) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SetStateWiseStamp(System.Collections.Generic.List<Model.StateWiseStampSC> lstState, string ExchCode, string lClientDet) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLThirdPartyChq
@@ -478,6 +527,13 @@ namespace BLL
     {
         public BLLUnRecoEntries(Model.modUser CurrentUserObj) { }
         public string UnRecoEntries(string VoucherSer) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BLLUsedUnusedCheque
+    {
+        public BLLUsedUnusedCheque(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getusedunusedchequedetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getusedunusedDosFile(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLValtetoScheduler
@@ -703,6 +759,7 @@ namespace BLL
         public bllAuditDailyHit(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DailyHit(Model.modDailyHitParam DailyHitParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile EntireMenuOperatorLoaded(System.DateTime dtFromDate, System.DateTime dtToDate, string cSoftwareType, string cFiredFrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SoftwareType() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAutoBeneficiary
@@ -892,6 +949,7 @@ namespace BLL
         public Model.clsZipFile getbenaccount(System.DateTime tdStartdate, System.DateTime tdenddate, int tnPledgetminus1, string tcExchangeOperation, int tnIncludeOwnPoaccount, string lcFileName, int tnNewFormat, string tcExchangecode, System.DateTime tcEndDate, int tnIgnoreRemissier, int tnSingleproaccount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getbenfilexport(string tcFilepath, string tcxmlfilename, System.DateTime dtstartdate, out string tcexporfile, string tcOperation, string tcExchangecode, int tnOldformat, string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMasterDetails(string tcSoftwareType, string tcOperator) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getPOAtoNBFCExport(string tcCertificatesubject, string tcDpcode, int tnDirectexport, string tcFilepath, string tcBentopoolXmlfile, System.DateTime tdExecutiondate, int tnEdpmversion, int tnSpeedeexport, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, string tcDepository, string tcTransfercriteria, string tcInstructiontype, int tnFreezerecords) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStockAgeing(int tnEntireexchange, string tcExchange, System.DateTime tdHoldingdate, string tcBeneficiaryfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStockAgeingDosfile(int tnEntireexchange, string tcExchange, System.DateTime tdTransactiondate, string tcBeneficiaryfilter, string tcFileName, int tnCopies, string p_OutputType, string tcBendpcodefilter, bool RunDate, bool RunTime, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, System.DateTime tdMarketdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -938,9 +996,11 @@ namespace BLL
     public class bllBenificiaryToPool
     {
         public bllBenificiaryToPool(Model.modUser CurrentUserObj) { }
+        public List<Model.clsZipFile> ExportDeliveryPosition(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, System.DateTime tdTransDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBeneficiaryToPool(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, System.DateTime tdHoldingupto, string tcDpid, int tnProductpickup, int tnNotionalentries, string tcDepository, string tcFilepath, System.DateTime tdTransactiondate, string tcTransfercritieria, string tcBackend, System.DateTime tdExecutiondate, string ClientCategory, ref string tblInstruction, int tnIgnoreSpanclient, int tnOfferforbuy, string tcScripcode, string tcExchangecode, string tcBooktypecode, int tnSettlement, int tnIgnorePledgeqty, System.DateTime tdPledgedate, int tnCusaaccount, ref string extraOutput, int tnUccInstruction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBenToPoolExport(string ListFileName, string BentopoolFile, string serial, string tcCertificatesubject, string tcDpcode, int tnDirectexport, int tndatasessionid, System.DateTime tdExecutiondate, string tcOperation, string tcTransfercriteria, int tnEdpmversion, int tnSpeedeexport, int tnPrefixformat, string tcTransferreasoncode, string tctransfer, int tnPhysicaltransfer, int tnOfferforbuy, int tnCusaaccount, ref string WarningMsg, string tcNseXmlfile, int tnEasiformat, int tnUccFormat, int tnBlockwithearlypayin) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDepositorName() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getDepositoryForDelPos() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNormalClients(string ClientCategory) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile UpdateSlipBookNumberUsed(int Used, string CBooktypeCode, int BookNumber, string slipBook, string ExchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1064,6 +1124,7 @@ namespace BLL
         public Model.clsZipFile GetBusinessDetails(System.DateTime tdStartdate, System.DateTime tdEnddate, double tnOrderamount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPldgeUnPledgeDetails(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPledgeCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetPledgeDetails(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPledgeDtlsDosfile(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, string tcFileName, int tnCopies, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getUnMarkPledgeStock(string tcPledgeCode, string tcScripCode, string tcincludemarginacc, string tcclearbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveData(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, double tnBrFund, double tnStockValue, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1151,6 +1212,9 @@ namespace BLL
         public Model.clsZipFile getcashbankdetails(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, ref string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string ctxtFileName, int tncopgReportoutput, string tcPreFinYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getcashbankDos(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, string tcBranchcode, int tnProductcode, string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string tcCashbankName, int tncopgReportoutput, int tnEntireexchange, int tnEntirebranch, string TelnoFen, int tnEntFirm, string Firmname, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcproductDisp, string PreFinancialYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCashBankRegi(int tnClientAngleselection, string OptionName, string PreFinancialYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getCashBankSummary(object p0, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, string tcOption, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getCBankSummary(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string PreFinancialYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getCBankSummaryDos(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, string tcBranchcode, int tnProductcode, string p_OutputType, string p_XmlFileName, string lcDosFileName, int tnCopies, string tcCashbankName, int tncopgReportoutput, int tnEntireexchange, int tnEntirebranch, string TelnoFen, int tnEntFirm, string Firmname, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcproductDisp, string tcPrOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateProcessGrid(System.Collections.Generic.List<Model.GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string ccboCbcode, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, bool RevDtEntDt, System.Collections.Generic.List<Model.getSeriesmaster> PickupSearies, ref string LcFileNamePath) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1170,6 +1234,13 @@ namespace BLL
         public string GetCashCompanyMasterView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref int SearchRecNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosCashCompanyMaster(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchCashCompanyMaster(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllCashDerFinPortfolio
+    {
+        public bllCashDerFinPortfolio(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetCashDerFinPortfolio(System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdPoadate, System.DateTime tdFinancialstartdate, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend, string tcFirmfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCashEquivalents
@@ -1201,6 +1272,7 @@ namespace BLL
         public Model.clsZipFile getCashSegmentFill(string _OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDerBillBreakup(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, string tcProductfilter, string tcScripfilter, int tnExcludeOptionsbf) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDosActualprofitloss(Model.ModTurnoverSC _ActualprofitlossParam, string tcfilename, int tncopies, int tnFileType, string OptType, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getGlobalposadd(string tcXmlfile, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getJobbingDelivery(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmFilter, string OptType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPortfolioDosFile(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string tcOptionType, string tcCriteria, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPortfolioposition(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, string OptType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1212,6 +1284,8 @@ namespace BLL
         public bllCategoryMaster(Model.modUser CurrentUserObj) { }
         public string ExProcCategoryMast(Model.CategoryParam vGetProcCategoryParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCategoryDetails(string Option, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertUpdateAppPerson(int Noptionprovider, string Cregionhead, string Crmchead, string Cceohead, string Cstockhead, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertUpdateChqRetMaster(string returncode, string statusI, string statusII, string statusIII, string Finalstatus, int DefaultStatus, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllChExecDate
@@ -1550,8 +1624,13 @@ namespace BLL
     public class bllCompBookTyp
     {
         public bllCompBookTyp(Model.modUser CurrentUserObj) { }
+        public clsZipFile getCourierGridDetails(string tcCourierCode, System.DateTime tdCourierdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getCouriermaster(string tcOrdercriteria, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getCouriermasterdaytoday(string tcOrdercriteria, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripCodedetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int Count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getScripexbooktype(string tcScripcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripexbooktype(string tcCode, string tnMarket, string tcScripcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertUpCorierDispatch(string CourierFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string Scripexbooktypeadd(string tcScripcode, string tcScripxmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ScripSearch(string tcmainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1628,6 +1707,14 @@ namespace BLL
         public string SetCourierMaster(Model.getCourierMaster vCourierParam, string UserAction, out string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllCreateNewFinancialYear
+    {
+        public bllCreateNewFinancialYear(Model.modUser CurrentUserObj) { }
+        public clsZipFile GetCreateNewFinancialYear() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Boolean GetTestConnection(string vUserName, string vPassword, string vServiceName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile SetNewFinancialYear(System.Collections.Generic.List<Model.SystemSupport.modCreateNewFinancialYear> vFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllCreateSignature
     {
         public bllCreateSignature(Model.modUser CurrentUserObj) { }
@@ -1691,10 +1778,23 @@ namespace BLL
     public class bllDashBoard
     {
         public bllDashBoard(Model.modUser CurrentUserObj) { }
+        public string GetCDSLClosingDate22(ref System.DateTime vClosingDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientImages(string vClientCode, int vFirmNo, string vDpBoid, string vSoftwareType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientInformation(string vClientCode, string Optype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientNotes(string vClientCode, string vSoftwareType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDashBoardSelectionCriteria(Model.modDashBoard vDashBoardCriteria, System.DateTime dTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDashBoradClientListTable(int nAngleSelection, string cOrderCriteria, string cMainString, string cSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getMiscDetails(string tcClientCode, Model.MISCDetails MISCDataContext) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetNSDLParam(string Clientcode, bool vIsFinanciaYear, bool vIsDpDetails, bool vIsHoldingDates, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile IVRLogDetails(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Nbfcctrl(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NSDLClientInformation(string p_ClientCode, bool p_IsHolding, bool p_IsTransaction, bool p_IsLedgerBalance, bool p_IsInstruction, bool p_IsFees, bool p_IsSignature, bool p_IsDemat, bool p_IsRemat, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, bool vCDSLAllHolding, System.DateTime vCDSLFromDate, System.DateTime vCDSLToDate, ref byte[] vSignature, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NSDLClientInstructions(string p_ClientCode, System.DateTime p_FromInstructionDate, System.DateTime p_ToInstructionDate, int p_FormSlipNo, int p_ToSlipNo, string p_SettlementNo, int p_InstructionsType, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NSDLClientWiseHolding(System.DateTime p_HoldingDate, System.DateTime p_ClosingDate, string p_FromClientCode, string p_ToClientCode, string p_FinYear, bool p_Ledgerbal, bool p_NoHolding, bool IsNSDL, int vFirmNumber, string vDp_ID, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NSDLClientWiseLedger(System.DateTime p_FromTransactionDate, System.DateTime p_ToTransactionDate, string p_FromClientCode, string p_ToClientCode, long p_SortOrder, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NSDLClientWiseTransaction(System.DateTime p_FromTransactionDate, System.DateTime p_ToTransactionDate, string p_FromClientCode, string p_ToClientCode, int p_SortOrder, string p_FinYear, bool p_HoldingLedgerbal, bool p_NoHolding, bool IsNSDL, int vFirmNumber, string vDp_ID, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDealerMaster
@@ -1712,6 +1812,14 @@ namespace BLL
         public Model.clsZipFile GetDebarredAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDebarredDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateDebarredEntity(DebarredEntityParam vDebarredEntity, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllDebtCredtAgeing
+    {
+        public bllDebtCredtAgeing(Model.modUser CurrentUserObj) { }
+        public string DebtCrdtSave(string p_Str, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDebtCredtAnalysis(int tnDatasessionid, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, string tcDbfalias, int tnAngleselection, double tnAmount, string tcBackend, int tnIgnorefirmnumber, string tcMainstring, string tcSubstring, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnTotaldays7, int tnTotaldays8, int tnTotaldays9, int tnTotaldays10, int tnTotaldays11, int tnTotaldays12, System.DateTime tdMarketDate, System.DateTime tdPoadate, int tnAgeingasperLD, string tcFirmfilter, string tcActiveClients, ref string p_Error, ref string lcXmlFileName, ref string[] RoleButtonArrey, ref string tcSebiageingdate, string tcColumnHeader, int tnIncludepreviousyear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getMasterDetails(string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDelSebiPayout
@@ -1855,7 +1963,9 @@ namespace BLL
     public class bllDirectPayout
     {
         public bllDirectPayout(Model.modUser CurrentUserObj) { }
+        public clsZipFile CtclExport(string tcExchange, string tcOperation, int tnchkSuccessflag) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ExportDirectpayout(Model.modDirectPayoutparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile ExportNotionalDemat(Model.modDirectPayoutparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAutobenformula(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBranchCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDirectPayoutddetails(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1884,9 +1994,18 @@ namespace BLL
         public string UpdateDpMaster(DpMasterParam vDpMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllDuplicateID
+    {
+        public bllDuplicateID(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetBranch(string lcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDuplicateID(int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, int tnAngleselection, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDuplicateIDDosFile(int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string p_xmlfile, string lctxtfilename, int tncopies, string lctelnofen, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllEarlyPayIn
     {
         public bllEarlyPayIn(Model.modUser CurrentUserObj) { }
+        public List<clsZipFile> ExportEarlyPayin(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnActualpayin, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, System.DateTime tdPreviousexecutiondate, bool tlPrincipaltoearlypayin, string tcTransfercriteria, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, int tnEasiformat, int tnDailyscripmaster, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetNotionalfile(string filename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2037,7 +2156,22 @@ namespace BLL
     public class bllFinanceScreen
     {
         public bllFinanceScreen(Model.modUser CurrentUserObj) { }
+        public clsZipFile getAccounts() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getAccountsAccCriteria(string strQuery) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientListDOS(string tcMainstring, FileDetailsFinStatement objFileDetailsFinStatement, FinancialGridFilter objFinancialGridFilter, FinanceFilterCriteria objFinanceFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientListDOS(int tnAngleselection, string tcMainstring, Model.FileDetailsFinStatement objFileDetailsFinStatement, Model.FinancialGridFilter objFinancialGridFilter, Model.FinanceFilterCriteria objFinanceFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string OrderCriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientSubInfo(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getFinalSumAccCriteria(string strQuery) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetFinancialReportNameBll(Model.FinanceFilterCriteria objFinanceFilterCriteria, Model.FinancialGridFilter objFinanceGridCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getFinancialstatement(FinanceFilterCriteria objFinanceFilterCriteria, FinancialGridFilter objFinancialGridFilter, bool IsLedgerTableUsed) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getFinancialstatement(DateTime tdStartdate, DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, int tnIgnorestartdate, int tnIgnoreExchange, int tnParticularexchange, string tcExchangecode, int tnParticularbranch, string tcBranchcode, string tcFirmFilter, int tnEconfirmFlag, int tnPrintacctwithouttran) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getFirmNumbers(string ClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getFirmWithoutCurrent() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getOpeningBalance(int tnAngleselection, Model.FinanceFilterCriteria objFinanceFilterCriteria, string _ClientCode, System.Collections.Generic.List<Model.AllCompanies> listFirmsWithoutCurrent, System.DateTime _StartDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSelctDetails(string OptName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSelectionDetails(ref string lcDrColorIndicator, ref string lcCrColorIndicator) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSelectionDetailsForPrint() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllFirmIntialMarginExposureCalculation
@@ -2051,6 +2185,8 @@ namespace BLL
     public class bllFirmLvlSecurity
     {
         public bllFirmLvlSecurity(Model.modUser CurrentUserObj) { }
+        public clsZipFile getDosInternetTradingvolume(int tnEntiredates, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcExchangefilter, int tnFileType, int tncopies, string tcfilename, int tnStrikepriceplusprem, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getInternetTradingvolume(int tnEntiredates, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcExchangefilter, int tnStrikepriceplusprem, string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMasterLabelidentifier() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string updateMasterlabel(string tcMstLblxmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2175,7 +2311,9 @@ namespace BLL
     {
         public bllImportExchange(Model.modUser CurrentUserObj) { }
         public string BFTrans(string Exch, string GroupCode, int Vallan, double PrevSett, int nMethodType, int UseIntCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile FileImpExpstat(int tnTrandatechk, System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<Model.clsZipFile> focloseout(System.Collections.Generic.List<Model.ExchSpanMarginSC> _listFoclose, System.DateTime Dtransaction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetCALTATRAContract(List<ExchSpanMarginSC> lstCALTATRAContract) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCloseOutTranDate(System.DateTime tdTransactiondate, string OptionName, out System.Collections.Generic.List<Model.ModSettleExchMast> _clientList) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetExchangeDetails(string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<Model.clsZipFile> getExpoDemattrans(System.Collections.Generic.List<Model.ExchSpanMarginSC> _listExpoDem, ref string WarningMsg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2326,10 +2464,12 @@ namespace BLL
     {
         public bllInstrumentMaster(Model.modUser CurrentUserObj) { }
         public string ExProcInstrumentMast(Model.InstrumentMaterParam vGetProcsInstruMastParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getChequeBounceBoxMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDosInstMast(string tcfilename, int tncopies, int tnFileType, string tcFirmname, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getHSNDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInstrumentDetails(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertHSNDetails(double nHSNCode, double nSACCode, double nCGSTPercent, double nSGSTPercent, double nIGSTPercent, double nUGSTPercent, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertUpdateChqBox(string cboxseries, int nboxfull, int ntotalentriesallowed, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllInstutionalXLSConfirmation
@@ -2427,6 +2567,7 @@ namespace BLL
     public class bllLDClassLibrary
     {
         public bllLDClassLibrary(Model.modUser CurrentUserObj) { }
+        public string CommonRolesDetails(System.Collections.Generic.List<string> RoleButton, string AddRole, string EditRole, ref string DeleteRole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile CommonRolesDetails(string AddRole, string EditRole, string DeleteRole, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string DeleteLayout(Model.LetterLayout layout) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DownloadFileBll(string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2435,6 +2576,7 @@ namespace BLL
         public Model.clsZipFile ExecuteGetLayout(string reportCode, string reportName, string cSoftwaretype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ExecuteGetLayoutLetter(string reportCode, string reportName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile FiletoClszip(string mZipFileLocation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getAdvanceSelection() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChartData(string vFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDepository(string Dpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2507,8 +2649,11 @@ namespace BLL
         public bllMarginStatus(Model.modUser CurrentUserObj) { }
         public System.Collections.Generic.List<string> GetDataMarginexcircallPDF(int tnLatestcircular, System.DateTime tdEnddate, string tcMainstring, string tcSubstring, string tcClispecfilter, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, int tnAngleselection, string tcClientfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, System.DateTime tdVardate, int tnMasterstock, string tcClientNameFilter, int tnExcludeeconfirm, string FileMiddleName, int tnCustomreport, string reportTypeName, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, int tnMasterAsAddition, int tnBenToPoolActual, int tnIgnorecusaaccount, System.DateTime tdBentopoolenddate, int tnIncludelasclientstock, int tnSegment, int tnPersonalvalfactor, int tnUseAgreementNumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMarginEmailDetails(System.DateTime tdTransDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile Marginclientdigitallist(System.DateTime tdTransactiondate, System.DateTime tdTranlessdate, int tnAngleselection, int tnDatasessionid, string tcClientfilter, string tcClientnamefilter, int tnExcludeeconfirm, string tcDigitalprovider, string tcFilepath, string ExistingZipFileName, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, System.DateTime tdVardate, int tnSegment) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile MarginClientList(System.DateTime tdTodaydate, System.DateTime tdTranlessdate, int tnAngleNumber, string tcClientfilter, string tcClientNameFilter, int tnExcludeeconfirm, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, System.DateTime tdVardate, int tnSegment, ref int dataSessionId) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Margincsvexport(int tnDatasessionid, string tcBackend, System.DateTime tdEnddate, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, System.DateTime tdMarketdate, System.DateTime tdVardate, string tcFilepath, ref string tcCsvfile, int tnScripvarmargin) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<string> Marginexcircall(int tnLatestcircular, System.DateTime tdEnddate, string tcMainstring, string tcSubstring, string tcClispecfilter, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, int tnAngleselection, string tcClientfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, System.DateTime tdVardate, int tnMasterstock, string tcClientNameFilter, int tnExcludeeconfirm, string FileMiddleName, int tnCustomreport, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, int tnMasterAsAddition, int tnBenToPoolActual, int tnIgnorecusaaccount, System.DateTime tdBentopoolenddate, int tnIncludelasclientstock, ref System.Collections.Generic.List<string> vXmlFileName, ref Model.clsZipFile ClientDet, ref string loCompanyDetails, int tnSegment, int tnPersonalvalfactor, int tnUseAgreementNumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile MarginStatusDeclarationDet(ref string DownLoadLocation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllMarketRate
@@ -2589,6 +2734,9 @@ namespace BLL
     public class bllNBFCValuation
     {
         public bllNBFCValuation(Model.modUser CurrentUserObj) { }
+        public clsZipFile ExportSEBIMTFDetails(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcOperation, string tcXmlFilename, double tnTotalfundsrequired, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecOperation, string tcBuySecExchangecode, string tcBuySecBooktypecode, int tnBuySecSettlement, DateTime tdMarketdate, int tnApplyelmrate, int tnNewformat, DateTime tdFinancedate, ref Model.clsZipFile loGrid, DateTime tdFinanceplusdate, int tnIncluderepledgestocks, int tnActualLedgermethod, string tcSqExchangecode, string tcSqBooktypecode, int tnSqSettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, int tnUseAgreementnumber, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getProductMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSEBIMTFDetails(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSecExchangecode, string tcSecBooktypecode, int tnSecSettlement, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecBuyExchangecode, string tcSecBuyBooktypecode, int tnSecBuySettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSebiMtfSqrOff(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, System.DateTime tdLedgerdate, int tnOnlyproductcr, string OptionName, int tnMtfvalfactor, double tnManualvalfactor, System.DateTime tdPreviousDt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getSEBQtrlySummary(int tnConsiderassettle, int tnIgnoreinstitution, int tnIgnoreSubbroker, int tnIgnoreclientwithzero) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStrikePriceDtls(string tcExchangeCode, string tcBookType, int tnSettlement, string tcCompCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2671,6 +2819,14 @@ namespace BLL
         public string GetNormalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllNormalInterDepository
+    {
+        public bllNormalInterDepository(Model.modUser CurrentUserObj) { }
+        public string ExportNotionalTransfer(string tcXmlfile, System.DateTime tdExecutiondate, int tnDirectexport, int tnTransnet, int tnSettlementPocket, string tcDepository, string tcOperation, string tcExchangecode, int tnSettlement, string tcGroupCode, string tcDpCode, string tcFiletoimport, out Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getNotionalTransfer(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcRcbdlfile, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, out string tcFiletoimport, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, System.DateTime tdExecutiondate, string tcFiletype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getNotionalTransferDosFile(string tcDepository, string tcAddress, string tcDpId, string tcFileName, string tcExchange, string tcBookType, int tnSettlement, string tcCMBPID, System.DateTime tdExecutionDate, string tcOutputFileName, int tnNoOfCopies, int tnExtraBlankLine, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllNotesPrefixMaster
     {
         public bllNotesPrefixMaster(Model.modUser CurrentUserObj) { }
@@ -2694,6 +2850,7 @@ namespace BLL
         public Model.clsZipFile getNotionalProfitLossDosFile(string Clientcodes, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNotionalReportNameBll(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripMaster(string tcMainString, string tcClientorScrip) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getShareIODematDosFile(string Clientcodes, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNotionalProfitLossSummary
@@ -2766,6 +2923,14 @@ namespace BLL
         public string SaveOperatorWiseProfileSetting(Model.ModOperatorWiseProfileSetting param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllOperatorWiseSecurity
+    {
+        public bllOperatorWiseSecurity(Model.modUser CurrentUserObj) { }
+        public clsZipFile getOperatorWiseDetail(string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getOperatorWiseSecurity(string Coperator, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveOperatorWiseSecurity(string tcFilename, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllOptionWriterBrokerage
     {
         public bllOptionWriterBrokerage(Model.modUser CurrentUserObj) { }
@@ -2802,6 +2967,9 @@ namespace BLL
         public string GetPOAIDDetails(Model.POAIDMasterEntity vPOAIdParam, string UserAction, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPOAIdDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPOAIdMaster(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetSubProductDetails(Model.SubProductMasterSC vSubProductParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetSubProductMaster(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSubProductMaster(out int count, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPOAPayin
@@ -2899,6 +3067,13 @@ namespace BLL
         public Model.clsZipFile ExProcPoacatMast(Model.PoacategoryParam vGetProcPoacatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getContentBranchFamily(int? vRecordnumber, bool AllRecords, bool Combo, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getPoacategory(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllPoolDetails
+    {
+        public bllPoolDetails(Model.modUser CurrentUserObj) { }
+        public clsZipFile getPoolDetails(Model.PoolDetailsparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getPoolDetailsDosfile(Model.PoolDetailsparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPortfolioPosition
@@ -3063,6 +3238,14 @@ namespace BLL
         public string SetReferenceMaster(Model.getReferenceMaster vReferenceMasterParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllRegionalMaster
+    {
+        public bllRegionalMaster(Model.modUser CurrentUserObj) { }
+        public string ExProcRegionalMast(Model.RegionalMasterParam vGetProcRegionalParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getRegionalDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getZonalCode(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllRelRiskFact
     {
         public bllRelRiskFact(Model.modUser CurrentUserObj) { }
@@ -3079,6 +3262,15 @@ namespace BLL
         public bllRelationshipMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetRelationshipMaster(System.Nullable<int> vRecordnumber, bool AllRecords, string vCourierCode, string tcOptionType, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetRelationshipMaster(Model.GetRelationshipMaster vRelationshipMasterParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllRenbevexFrontendpref
+    {
+        public bllRenbevexFrontendpref(Model.modUser CurrentUserObj) { }
+        public clsZipFile getExchRule(int tnctclsoftware, string lcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetExportedClforFrontendPref(int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireFamily, string tcFamilyfilter, int tnEntiredealer, string tcDealerfilter, int tnEntireteam, string tcTeamfilter, int tnEntireintroducer, string tcIntrofilter, int tnEntireRelationship, string tcRelationfilter, int tnEntiresubfamily, string tcSubfamilyfilter, int tnSoftwareprovider, string tcComFirmnumber, string tcPeriodicityfilter, string tcVersionControl, int tnTemplateselection) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getrelifrontendprf(string tcPeriodicity, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireFamily, string tcFamilyfilter, int tnEntiredealer, string tcDealerfilter, int tnEntireteam, string tcTeamfilter, int tnEntireintroducer, string tcIntrofilter, int tnEntireRelationship, string tcRelationfilter, int tnEntiresubfamily, string tcSubfamilyfilter, int tnSoftwareprovider, int tnTemplateselection) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateFrontendpre(string tcFilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllRequestProcessMaster
@@ -3209,10 +3401,12 @@ namespace BLL
     {
         public bllSendEmail(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientdetails(string Calledfrom, string lcBranchfilter, string lcFamilyfilter, string lcClientfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientFiltereddetails(string lcBranchfilter, string lcFamilyfilter, string lcClientfilter, System.Collections.Generic.List<Model.SendEmailClientDetails> listClients) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getreportdetails(string CalledFrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getReportwiseBody(string RptCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveMailBody(System.Collections.Generic.List<Model.ReportDetailsEmailSend> listreports) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Data.DataTable SendDueDateEmail(System.Collections.Generic.List<Model.SendEmailClientDetails> listClients, string lcBranchfilter, string lcFamilyfilter, string lcClientfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string Serverfileupload(string tcSourcefile, string tcFilename, Model.modSendEmail param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllService1
@@ -3364,7 +3558,9 @@ namespace BLL
     public class bllSpanPickupMaster
     {
         public bllSpanPickupMaster(Model.modUser CurrentUserObj) { }
+        public clsZipFile ChargeCodeSearch(string tcmainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSpanPickup(string tcChargeCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSpanPickUpDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ModifySpanData(System.Collections.Generic.List<Model.SpanPickup> _lstSpanData, string UserOperation, string oldChargCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SpanPickupData(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SpanPickupExcel(System.Nullable<int> p0, bool p1, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3455,6 +3651,12 @@ namespace BLL
     {
         public bllSydaliaWMSReport(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile SpJavelineexport(Model.ModSydaliaWmsReport ModWMCReport, ref Model.clsZipFile SaveFile, ref string lcJavellinSuccessFileName, ref string lcJavellingErrorFileName, ref string lcJavellingLedgerFileName, ref string FileStatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllSystemConfigure
+    {
+        public bllSystemConfigure(Model.modUser CurrentUserObj) { }
+        public String SetSystemConfiguration(Model.SystemSupport.modSystemConfigure vSystemConfigure) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTeamLeaderMaster
@@ -3698,6 +3900,14 @@ namespace BLL
         public string ExProcVovSeriesMast(Model.GetVoucharSeriesParam vGetProcVovSeriesMastExeParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getVovSeriesMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllWMSDetails
+    {
+        public bllWMSDetails(Model.modUser CurrentUserObj) { }
+        public clsZipFile get2or3dpdetails(string Clientcode, string Optiion) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string WMSUpdateData(string FileName, string Optiion) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllWebPortalAuthentication
