@@ -40,6 +40,7 @@ using FenraTo.LDErrorWriter;
 using DevExpress.XtraReports.UI;
 using FenraTo.Master;
 using FenraTo.AddonProxy;
+using FenraTo.Web.Reports;
 using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.Master

@@ -23,6 +23,7 @@ using DevExpress.XtraReports.UI;
 using FenraTo.ReportDataProxy;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Mvvm.POCO;
+using FenraTo.Web.Reports;
 
 
 namespace FenraTo.Master.BrokerageMaster

@@ -18,6 +18,7 @@ using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
 using Model;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.BrokerageMaster
 {

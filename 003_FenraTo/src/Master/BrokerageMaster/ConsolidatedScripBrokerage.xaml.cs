@@ -19,6 +19,7 @@ using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
+using FenraTo.Web.Reports;
 using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.Master.BrokerageMaster

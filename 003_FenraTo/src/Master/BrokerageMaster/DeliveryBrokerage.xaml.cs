@@ -33,6 +33,7 @@ using TalteTra;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
 using FenraTo.AddonProxy;
+using FenraTo.Web.Reports;
 using ButtonType = AppControls.ButtonType;
 #endregion
 

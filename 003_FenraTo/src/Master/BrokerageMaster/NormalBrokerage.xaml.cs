@@ -16,6 +16,7 @@ using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Printing;
 using DevExpress.Xpf.Grid;
+using FenraTo.Web.Reports;
 namespace FenraTo.Master.BrokerageMaster
 {
     public partial class NormalBrokerage : BaseControl, IBaseControl

@@ -27,6 +27,7 @@ using System.Reflection;
 using FenraTo.CustomControl;
 using FenraTo.MasterProxy;
 using DevExpress.Xpf.Editors.DataPager;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.BrokerageMaster
 {

@@ -33,6 +33,7 @@ using DevExpress.Data.Helpers;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Core.Internal;
 using DevExpress.Xpf.Core.Native;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.BrokerageMaster
 {

@@ -376,7 +376,7 @@ namespace FenraTo.Master.ClientMaster
             }
             else
             {
-                Microsoft.Win32.OpenFileDialog file = new Microsoft.Win32.OpenFileDialog();
+                OpenFileDialog file = new OpenFileDialog();
 
                 file.Filter = "(*.*)|*.*";
 

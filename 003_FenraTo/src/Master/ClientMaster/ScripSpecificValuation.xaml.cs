@@ -210,7 +210,7 @@ namespace FenraTo.Master.ClientMaster
         /// </summary>
         private void Import()
         {
-            Microsoft.Win32.OpenFileDialog openCsvFileDialog = new Microsoft.Win32.OpenFileDialog();
+            OpenFileDialog openCsvFileDialog = new OpenFileDialog();
             openCsvFileDialog.Filter = "(*.*)|*.*";
             if (openCsvFileDialog.ShowDialog() == true)
             {

@@ -27,6 +27,7 @@ using DevExpress.Xpf.PdfViewer;
 using FenraTo.LDErrorWriter;
 using TalteTra;
 using FenraTo;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.CompanyMaster
 {

@@ -20,6 +20,7 @@ using DevExpress.Xpf.Printing;
 using FenraTo.ReportDataProxy;
 using TalteTra;
 using DevExpress.Xpf.Editors.Settings;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.ExtraChargesMaster
 {

@@ -21,6 +21,7 @@ using DevExpress.Xpf.Editors.Settings;
 using FenraTo.CustomControl;
 using DevExpress.Xpf.Editors.DataPager;
 using DevExpress.XtraReports.UI;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.ExtraChargesMaster
   {

@@ -20,6 +20,7 @@ using FenraTo.ReportDataProxy;
 using Model;
 using DevExpress.XtraReports.UI;
 using Xceed.Wpf.Toolkit;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.GeneralMaster
 {

@@ -53,7 +53,7 @@ namespace FenraTo.Master.GeneralMaster
         Uploader objUploader = null;
         StreamReader loBankPledgeScripImport = null;
         SearchBox mBrowseBox = new SearchBox();
-        Microsoft.Win32.OpenFileDialog objOFD = null;
+        OpenFileDialog objOFD = null;
         SearchBox grdColumnGenerate = null;
         string lcOptionType = "";
         DayToDayServiceClient proxyday = null;
@@ -274,7 +274,7 @@ namespace FenraTo.Master.GeneralMaster
 
             lcFileNm = String.Empty;
             lcExchFle = String.Empty;
-            objOFD = new Microsoft.Win32.OpenFileDialog();
+            objOFD = new OpenFileDialog();
             objOFD.Multiselect = false;
             objOFD.Filter = "All files (*.*)|*.*";
             if (objOFD.ShowDialog() == true)

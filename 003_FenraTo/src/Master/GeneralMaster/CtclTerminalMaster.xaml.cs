@@ -22,6 +22,7 @@ using DevExpress.Xpf.Editors;
 using DevExpress.Data;
 using Model;
 using System.Reflection;
+using FenraTo.Web.Reports;
 namespace FenraTo.Master.GeneralMaster
 {
     public partial class CtclTerminalMaster : BaseControl, IBaseControl

@@ -16,6 +16,7 @@ using System.Windows.Input;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
 using DevExpress.Xpf.Grid;
+using FenraTo.Web.Reports;
 
 
 namespace FenraTo.Master.GeneralMaster

@@ -18,6 +18,7 @@ using DevExpress.Xpf.Editors;
 using FenraTo.AddonProxy;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.GeneralMaster
 {

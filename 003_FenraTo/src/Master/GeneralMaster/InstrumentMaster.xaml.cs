@@ -29,6 +29,7 @@ using DevExpress.XtraReports.Parameters;
 using System.Xml.Serialization;
 using DevExpress.Xpf.Layout.Core;
 using DevExpress.XtraRichEdit.Layout;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.GeneralMaster {
     public partial class InstrumentMaster : BaseControl {

@@ -23,6 +23,7 @@ namespace FenraTo.Master.GeneralMaster
     using System.ComponentModel;
     using DevExpress.Xpf.Core.Native;
     using System.Windows.Controls;
+    using FenraTo.Web.Reports;
 
     /// <summary>
     /// <para>class NarrationMaster</para>

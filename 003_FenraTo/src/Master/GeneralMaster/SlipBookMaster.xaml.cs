@@ -9,6 +9,7 @@ using TalteTra;
 using System.ServiceModel;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.DataPager;
+using FenraTo.Web.Reports;
 namespace FenraTo.Master.GeneralMaster
 {
   

@@ -21,6 +21,7 @@ using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
 using Model;
 using FenraTo.CustomControl;
+using FenraTo.Web.Reports;
 
 //LD-INFO:Namespace|LDMain.Master.TerminalMaster
 

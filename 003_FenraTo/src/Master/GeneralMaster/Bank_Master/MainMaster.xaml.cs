@@ -25,6 +25,7 @@ using System.Reflection;
 using DevExpress.Xpf.Editors.Popups;
 using System.Xml.Linq;
 using FenraTo.LDErrorWriter;
+using FenraTo.Web.Reports;
 using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.Master.GeneralMaster.Bank_Master
