@@ -23,6 +23,7 @@ using DevExpress.XtraReports.UI;
 using FenraTo.ReportDataProxy;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Mvvm.POCO;
+using FenraTo.Web.Reports;
 
 
 namespace FenraTo.Master.BrokerageMaster
@@ -304,7 +305,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found for Editing.", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found for Editing.", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -341,7 +342,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found for Deletion", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found for Deletion", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -363,7 +364,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -394,7 +395,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             if (LayoutRoot.DataContext == null)
             {
-                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.OK);
+                ErrorWindow.Result loRes = MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
                 ctxtBrokCode.Focus();
             }
@@ -438,7 +439,7 @@ namespace FenraTo.Master.BrokerageMaster
             else
             {
                 this.IsLoading = false;
-                MessageHelper.Show("Record " + CurrCRUDState + " Successfully", CurrCRUDState + " Successfully", MsgBoxBtnType.OK);
+                MessageHelper.Show("Record " + CurrCRUDState + " Successfully", CurrCRUDState + " Successfully", MsgBoxBtnType.Ok);
                 // After Deleted the first record is reloaded. After Inserted the form is cleared
                 // and left open for the next entry. After Updated the form is locked again and the
                 // pager is re-enabled.
@@ -699,7 +700,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
             catch (Exception e)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -713,7 +714,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
             catch (Exception e)
             {
-                FenraTo.EvnoNia.EvnoNia.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -795,7 +796,7 @@ namespace FenraTo.Master.BrokerageMaster
 
         }
 
-        private void GrConCFBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConCFBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;
@@ -1252,7 +1253,7 @@ namespace FenraTo.Master.BrokerageMaster
                         else
                         {
 
-                            MessageHelper.Show("No Detail Found.", "No Data", MsgBoxBtnType.OK);
+                            MessageHelper.Show("No Detail Found.", "No Data", MsgBoxBtnType.Ok);
                         }
                     }
                 }

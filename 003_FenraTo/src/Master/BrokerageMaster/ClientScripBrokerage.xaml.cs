@@ -18,6 +18,7 @@ using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
 using Model;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.BrokerageMaster
 {
@@ -1127,7 +1128,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
         }
 
-        private void GrConCSBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConCSBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;

@@ -19,6 +19,8 @@ using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
+using FenraTo.Web.Reports;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.Master.BrokerageMaster
 {
@@ -822,7 +824,7 @@ namespace FenraTo.Master.BrokerageMaster
 
         #region GridView Keydown Event
 
-        private void GrConCSBrok_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConCSBrok_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;

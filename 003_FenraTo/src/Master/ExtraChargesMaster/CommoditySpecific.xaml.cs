@@ -20,6 +20,7 @@ using DevExpress.Xpf.Printing;
 using FenraTo.ReportDataProxy;
 using TalteTra;
 using DevExpress.Xpf.Editors.Settings;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.ExtraChargesMaster
 {
@@ -1025,7 +1026,7 @@ namespace FenraTo.Master.ExtraChargesMaster
                 }
             }
         }
-        private void GrConCommSpecific_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+        private void GrConCommSpecific_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;

@@ -21,6 +21,7 @@ using DevExpress.Xpf.Editors.Settings;
 using FenraTo.CustomControl;
 using DevExpress.Xpf.Editors.DataPager;
 using DevExpress.XtraReports.UI;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.ExtraChargesMaster
   {
@@ -667,7 +668,7 @@ namespace FenraTo.Master.ExtraChargesMaster
                 mClientSearch.Hide();
               }
           }
-         private void GrConCommTurnOver_PreviewKeyDown(object sender, PreviewKeyPressedArgs e)
+         private void GrConCommTurnOver_PreviewKeyDown(object sender, AppControls.PreviewKeyPressedArgs e)
           {
             TableView view = sender as TableView;
             GridControl grid = view.Grid;

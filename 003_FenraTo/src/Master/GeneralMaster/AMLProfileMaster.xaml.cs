@@ -20,6 +20,7 @@ using FenraTo.ReportDataProxy;
 using Model;
 using DevExpress.XtraReports.UI;
 using Xceed.Wpf.Toolkit;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.Master.GeneralMaster
 {
@@ -195,7 +196,7 @@ namespace FenraTo.Master.GeneralMaster
                 {
                     ErrorWindow.Result result = MessageHelper.Show("Record " + CurrCRUDState + " Successfully",
                         "Record");
-                    if (result == ErrorWindow.Result.OK)
+                    if (result == ErrorWindow.Result.Ok)
                     {
                         Dispatcher.BeginInvoke(() => { ctxtAMLProfileCode.Focus(); }
                         );

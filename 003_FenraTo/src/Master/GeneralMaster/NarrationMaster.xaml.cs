@@ -23,6 +23,7 @@ namespace FenraTo.Master.GeneralMaster
     using System.ComponentModel;
     using DevExpress.Xpf.Core.Native;
     using System.Windows.Controls;
+    using FenraTo.Web.Reports;
 
     /// <summary>
     /// <para>class NarrationMaster</para>
@@ -1036,7 +1037,7 @@ namespace FenraTo.Master.GeneralMaster
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1076,7 +1077,7 @@ namespace FenraTo.Master.GeneralMaster
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1130,7 +1131,7 @@ namespace FenraTo.Master.GeneralMaster
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void mProcMaster_ExProcNarrtionMastCompleted(object sender, ExProcNarrtionMastCompletedEventArgs e)
@@ -1173,7 +1174,7 @@ namespace FenraTo.Master.GeneralMaster
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
 
         }
@@ -1220,7 +1221,7 @@ namespace FenraTo.Master.GeneralMaster
             catch (Exception ex)
             {
                 IsLoading = false;
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion
