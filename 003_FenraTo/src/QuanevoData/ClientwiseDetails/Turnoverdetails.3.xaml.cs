@@ -30,7 +30,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
         /// This event fires when the PDF batchreport generation progress is changed. This event will get initiated once Number of PDF report generated is updated
         /// Avoiding Http Timeout exception
         /// </summary>
-        void _loReportProgressServiceClient_PdfGeneratedCountReceived(object sender, PdfGeneratedCountReceivedEventArgs e)
+        void _loReportProgressServiceClient_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
         {
             // The loading panel is shown again on every progress message. Each message reports
             // that more PDFs are done, which keeps the long run from looking idle.

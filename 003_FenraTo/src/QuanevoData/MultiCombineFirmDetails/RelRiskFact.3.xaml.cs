@@ -27,7 +27,7 @@ using Model;
 
 namespace FenraTo.QuanevoData.MultiCombineFirmDetails
 {
-    public partial class RelRiskFact : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+    public partial class RelRiskFact : BaseControl, IBaseControl
     {
         #region Public Variable/Function Declaration Part
 

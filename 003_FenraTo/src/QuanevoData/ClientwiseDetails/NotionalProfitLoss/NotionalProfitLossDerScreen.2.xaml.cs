@@ -31,7 +31,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
     /// <summary>
     /// Interaction logic for NotionalProfitLossDerScreen.xaml    
     /// </summary>
-    public partial class NotionalProfitLossDerScreen : BaseControl, System.Windows.Markup.IComponentConnector {
+    public partial class NotionalProfitLossDerScreen : BaseControl {
 
         #region clinet  //1
 

@@ -36,7 +36,7 @@ using FenraTo.LDErrorWriter;
 
 namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
 {
-    public partial class BeneficiaryAccounts : BaseControl, IBaseControl, IComponentConnector
+    public partial class BeneficiaryAccounts : BaseControl, IBaseControl
     {
         /// <summary>
         /// Exports the main holding grid to a spreadsheet whose title and file name depend on

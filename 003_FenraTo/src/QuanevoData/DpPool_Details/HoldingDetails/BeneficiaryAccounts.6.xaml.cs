@@ -6,7 +6,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails {
     /// <summary>
     /// BeneficiaryAccounts
     /// </summary>
-    public partial class BeneficiaryAccounts : AppControls.BaseControl, AppControls.IBaseControl, System.Windows.Markup.IComponentConnector {
+    public partial class BeneficiaryAccounts : AppControls.BaseControl, AppControls.IBaseControl {
 
         /// <summary>
         /// Holding Button Click

@@ -6,7 +6,7 @@ using System.Windows.Controls;
 
 namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
 {
-    public partial class BeneficiaryAccounts : AppControls.BaseControl, AppControls.IBaseControl, System.Windows.Markup.IComponentConnector
+    public partial class BeneficiaryAccounts : AppControls.BaseControl, AppControls.IBaseControl
     {
         #region 'Created Dynamically Control'
 

@@ -20,7 +20,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
     /// <summary>
     /// Interaction logic for CashSegmentCumulative.xaml
     /// </summary>
-    public partial class CashSegmentCumulativeFile : AppControls.BaseDXWindow, IComponentConnector, IStyleConnector
+    public partial class CashSegmentCumulativeFile : AppControls.BaseDXWindow
     {
         /// <summary>
         /// Runs when the cost-basis report request finishes. It fetches and renames the XML file,

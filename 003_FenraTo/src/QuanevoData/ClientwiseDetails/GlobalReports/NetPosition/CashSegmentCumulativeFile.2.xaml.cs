@@ -19,7 +19,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
     /// <summary>
     /// Interaction logic for CashSegmentCumulativeFile.xaml
     /// </summary>
-    public partial class CashSegmentCumulativeFile : BaseDXWindow, System.Windows.Markup.IComponentConnector, System.Windows.Markup.IStyleConnector
+    public partial class CashSegmentCumulativeFile : BaseDXWindow
     {
         private static string EscapeSqlLiteral(string value)
         {
