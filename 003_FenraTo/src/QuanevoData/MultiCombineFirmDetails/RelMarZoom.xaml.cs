@@ -9,6 +9,7 @@ using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Grid;
 using AppControls;
 using Model;
+using static FenraTo.MarRiskMonitordashboard;
 
 #endregion
 

@@ -433,7 +433,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                                 BinaryWriter writer = new BinaryWriter(dialog.OpenFile());
                                 writer.Write(e.Result.ZipStream);
                                 writer.Close();
-                                AppControls.ErrorWindow.Result oRes = AppControls.MessageHelper.Show("Csv file Downloaded Successfully", "Done", AppControls.MsgBoxBtnType.OK);
+                                AppControls.ErrorWindow.Result oRes = AppControls.MessageHelper.Show("Csv file Downloaded Successfully", "Done", AppControls.MsgBoxBtnType.Ok);
                                 // The follow-up unzip-and-open is only offered when the message
                                 // helper returns Open from an OK-type box.
                                 if (oRes == AppControls.ErrorWindow.Result.Open)

@@ -6,7 +6,6 @@ using System.Windows.Controls;
 //Added Reference
 using AppControls;
 using System.Collections;
-using Model = FenraTo.QueryDataProxy;
 using System.ComponentModel;
 using System.Windows.Interop;
 using System.Windows.Threading;
@@ -405,7 +404,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
             if (lcOption != "Zoom")
             {
                 objService = ServiceFactory.CreateQuanevoDataClient();
-                objService.RelRiskFactCompleted += new EventHandler<Model.RelRiskFactCompletedEventArgs>(objService_RelRiskFactCompleted);
+                objService.RelRiskFactCompleted += new EventHandler<FenraTo.QueryDataProxy.RelRiskFactCompletedEventArgs>(objService_RelRiskFactCompleted);
                 objService.RelRiskFactAsync(tcBackend, lnOption, tcDbfalias, tnHaircut, dTransactiondate, tnlosspercentage, tnProfitpercentage, tnExcludevb, tnAngleselection, dCashPayindate, dFOPayindate, lcIudsstring, lcCudsstring, tlCategoryclient, tnIgnorespan, tnClearbalance, tnOssalesper, tnClearStocks, lcFirmstring, tcExchangeFilter, tcDatacriteria, CurrentCompany.Firmnumber, tnBalancemargin, tnProductgroup, tnClitypeusd, tnProdtypeusd, tnBdrcodeusd, tnClicatusd, tnChargeInterest, tnCreditInterest, dStartDate, dEndDate, tnExcludefo, tnSetoff, lcExchangecode, tnChargeabove, lnSetoffcash, dCommoditydate, tcComFirmnumber, tnSchemeper, lcOption, lnDelaypaychrg, tnDpCharges, tdDpStartdate, tdDpenddate, tnBentopoolcharge, tnIntercharge, tnOffmarket, tdMarketdate, tnInpercentage, tnBothside, tnPerscriponlyonce, tcDematfilter, tnExcludePOA, CurrentCompany.FinancialYear, txtloginsettingchk, txtmasterspan, lnFuturereceipt, dtxtSapn.DateTime, tnIgnorecusaaccount, lnignorepoabenefit, tnage, lndeducttodayvar, dtxtPOADt.DateTime, lnignoreladenStocks, lnmandatedcollectdelprocess);
             }
             else
@@ -433,7 +432,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
             DateTime lddate = DateTime.ParseExact(Helper.year4Dig(dtxtTransactiondate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
             tcFilename = "Stock_Limit_Risk_" + DateTime.Now.ToString("ddMMyyyy") + ".txt";
             objService = ServiceFactory.CreateQuanevoDataClient();
-            objService.SaveStockLimitFileCompleted += new EventHandler<Model.SaveStockLimitFileCompletedEventArgs>(objService_SaveStockLimitFileCompleted);
+            objService.SaveStockLimitFileCompleted += new EventHandler<FenraTo.QueryDataProxy.SaveStockLimitFileCompletedEventArgs>(objService_SaveStockLimitFileCompleted);
             objService.SaveStockLimitFileAsync(CurrentCompany.Firmnumber, tcFilename, lddate);
         }
 
@@ -499,7 +498,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
         {
             DateTime lddate = DateTime.ParseExact(Helper.year4Dig(dtxtTransactiondate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
             objService = ServiceFactory.CreateQuanevoDataClient();
-            objService.GetDatesCompleted += new EventHandler<Model.GetDatesCompletedEventArgs>(objService_GetDatesCompleted);
+            objService.GetDatesCompleted += new EventHandler<FenraTo.QueryDataProxy.GetDatesCompletedEventArgs>(objService_GetDatesCompleted);
             objService.GetDatesAsync(lddate, "MultiFirmC2015");
         }
 
@@ -542,7 +541,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
         /// </summary>
         private Boolean CommandSaveSetting()
         {
-            ErrorWindow.Result rslt = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.yesnocancel);
+            ErrorWindow.Result rslt = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.YesNoCancel);
             if (rslt == ErrorWindow.Result.Yes)
             {
                 IsLoading = true;

@@ -412,11 +412,11 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
             // Assigning a fresh default state means every instance opens the column chooser with
             // default settings.
             grdRelRiskFact.View.ColumnChooserState = new DevExpress.Xpf.Core.DefaultColumnChooserState();
-            base.ButtonFuncCall();
+            ButtonFuncCall();
             // View and Save stay disabled after ButtonFuncCall has set up the default button
             // state. Calling ButtonFuncCall after these lines would bring the defaults back.
-            navCrud.EnableButton(actionType: ButtonType.View, isTrue: false);
-            navCrud.EnableButton(actionType: ButtonType.Save, isTrue: false);
+            navCrud.EnableButton(ButtonType.View, false);
+            navCrud.EnableButton(ButtonType.Save, false);
             // The focus call is queued on the dispatcher rather than made directly. This lets it
             // run after the layout work still pending from load has been processed.
             MyExtendedMethods.BeginInvoke(this.Dispatcher, new Action(() =>

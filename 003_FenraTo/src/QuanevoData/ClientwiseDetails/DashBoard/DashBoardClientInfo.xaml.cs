@@ -99,7 +99,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             // tabDPInfo otherwise. Requires Loaded to have run first, because the proxy is only
             // created there.
             _QuanevoProxy.DPClientInformationAsync(_DPParam.cBoid, false, false, false, false, true, false, false, false, _DPParam.cFinancialYear, IsNSDL,
-                                                _DPParam.nFirmNumber, _DPParam.cDPNumber, false, _DPParam.dStartDate, _DPParam.dEndDate, (IsNSDL) ? DashBoardForms.DPInfo : DashBoardForms.tabDPInfo);
+                                                Convert.ToInt32(_DPParam.nFirmNumber), _DPParam.cDPNumber, false, _DPParam.dStartDate, _DPParam.dEndDate, (IsNSDL) ? DashBoardForms.DPInfo : DashBoardForms.tabDPInfo);
         }
 
 

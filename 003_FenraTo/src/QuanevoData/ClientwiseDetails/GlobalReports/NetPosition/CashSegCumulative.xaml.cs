@@ -29,6 +29,13 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 
         #region Declaration
 
+        /// <summary>
+        /// The menu option this report runs for; SelectionCriteria, GridColumGenerator and the
+        /// print paths branch on it. The dashboard sets it after construction.
+        /// </summary>
+        public string OptionType = string.Empty;
+        private bool IsDashBoard = false;
+
 
 
         /// <summary>
@@ -64,5 +71,28 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         }
 
         #endregion writing Progressbar
+
+        public CashSegCumulative(bool tlDashBoard) : this(string.Empty, tlDashBoard)
+        {
+        }
+
+        public CashSegCumulative(string tcOptionType, bool tlDashBoard)
+        {
+            InitializeComponent();
+            IsDashBoard = tlDashBoard;
+            OptionType = tcOptionType;
+            if (!string.IsNullOrEmpty(OptionType))
+                GridColumGenerator();
+        }
+
+        public string GetTitle()
+        {
+            return "Global Report";
+        }
+
+        public Control DefaultFocusableControl
+        {
+            get { return txtAccCode; }
+        }
     }
 }
