@@ -18,6 +18,58 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
 {
     public partial class NotionalProfitLossClientFile : BaseControl, IBaseControl
     {
+        #region Controls created by InitializeComponent
+        internal LayoutControl LayoutRoot;
+        internal LayoutGroup layoutGroup3;
+        internal LayoutGroup layoutGroup6;
+        internal LayoutGroup lytgCollDtls;
+        internal ComboBoxEdit cboSendOutputto;
+        internal LayoutItem layoutItem1;
+        internal TextEdit txtFileName;
+        internal LayoutItem layoutItem2;
+        internal SpinEdit spNoOfCopies;
+        internal LayoutItem layoutItem3;
+        internal CheckEdit chkPageSkip;
+        internal LayoutItem layoutItem5;
+        internal CheckEdit chkSelectedClient;
+        internal LayoutItem lcSelectedClient;
+        internal CheckEdit chkIncludebf;
+        internal LayoutItem lytIncludebf;
+        internal CheckEdit chkOnlyMismatch;
+        internal LayoutItem lytOnlyMismatch;
+        internal ComboBoxEdit cmbDeliveryType;
+        internal LayoutItem lytDeliveryType;
+        internal ComboBoxEdit cboRptTyp;
+        internal LayoutItem lytRepType;
+        internal CheckEdit chkDelivery;
+        internal LayoutItem lytDelivery;
+        internal LayoutGroup lytgExchange;
+        internal ComboBoxEdit ccboExchange;
+        internal LayoutItem lblExchange;
+        internal LayoutGroup lytDate;
+        internal DateEdit dtxtDateFrom;
+        internal DateEdit dtxtDateTo;
+        internal LayoutGroup lytgStatus;
+        internal ComboBoxEdit ccboStatus;
+        internal LayoutItem lblStatus;
+        internal LayoutGroup layoutGroup11;
+        internal LayoutGroup layoutGroup12;
+        internal TextEdit txtFrom;
+        internal LayoutItem layoutItem18;
+        internal TextEdit txtTo;
+        internal LayoutItem layoutItem19;
+        internal LayoutGroup layGroupRangeUDS;
+        internal ButtonEdit butNameFrom;
+        internal LayoutItem layItemFrom;
+        internal TextEdit txtFromClientCode;
+        internal LayoutItem layoutItem22;
+        internal ButtonEdit butNameTo;
+        internal LayoutItem layItemTo;
+        internal TextEdit txtToClientCode;
+        internal LayoutItem layoutItem23;
+        internal ActionControl navCrud;
+        #endregion
+
         public void InitializeComponent()
         {
             LayoutRoot = new LayoutControl { Orientation = System.Windows.Controls.Orientation.Vertical };
