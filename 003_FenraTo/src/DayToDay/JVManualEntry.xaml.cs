@@ -285,7 +285,7 @@ namespace FenraTo.DayToDay
             grvwAutoCashBank.CellValueChanging += new CellValueChangedEventHandler(grvwAutoCashBank_CellValueChanging);
             grAutoCashBank.CurrentColumnChanged += new CurrentColumnChangedEventHandler(grAutoCashBank_CurrentColumnChanged);
             grvwAutoCashBank.CellValueChanged += new CellValueChangedEventHandler(grvwAutoCashBank_CellValueChanged);
-            grvwAutoCashBank.PreviewKeyPressed += new System.EventHandler<PreviewKeyPressedArgs>(grvwAutoCashBank_PreviewKeyPressed);
+            grvwAutoCashBank.PreviewKeyPressed += new System.EventHandler<AppControls.PreviewKeyPressedArgs>(grvwAutoCashBank_PreviewKeyPressed);
             chkBal.Validate += new ValidateEventHandler(chkBal_Validate);
             chkIncome.Checked += chkIncome_Checked;
             chkIncome.Unchecked += chkIncome_Checked;
@@ -1681,7 +1681,7 @@ namespace FenraTo.DayToDay
             CurrentNarration = ((ButtonEdit)sender).Text;
         }
 
-        void grvwAutoCashBank_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        void grvwAutoCashBank_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             bool lcCtrl = false, lcSft = false;
             if (Keyboard.Modifiers.HasFlag(ModifierKeys.Shift))
@@ -2121,7 +2121,7 @@ namespace FenraTo.DayToDay
             grvwAutoCashBank.CellValueChanging -= new CellValueChangedEventHandler(grvwAutoCashBank_CellValueChanging);
             grAutoCashBank.CurrentColumnChanged -= new CurrentColumnChangedEventHandler(grAutoCashBank_CurrentColumnChanged);
             grvwAutoCashBank.CellValueChanged -= new CellValueChangedEventHandler(grvwAutoCashBank_CellValueChanged);
-            grvwAutoCashBank.PreviewKeyPressed -= new System.EventHandler<PreviewKeyPressedArgs>(grvwAutoCashBank_PreviewKeyPressed);
+            grvwAutoCashBank.PreviewKeyPressed -= new System.EventHandler<AppControls.PreviewKeyPressedArgs>(grvwAutoCashBank_PreviewKeyPressed);
             chkBal.Validate -= new ValidateEventHandler(chkBal_Validate);
             grvwAutoCashBank.ShowGridMenu -= new DevExpress.Xpf.Grid.GridMenuEventHandler(grvwAutoCashBank_ShowGridMenu);
             checkEdit1.Checked -= new System.Windows.RoutedEventHandler(checkEdit1_Checked);

@@ -435,7 +435,7 @@ namespace FenraTo.DayToDay
             viewScripDetails.FocusedColumnChanged += viewScripDetails_FocusedColumnChanged;
         }
 
-        private void viewScripDetails_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void viewScripDetails_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             var view = sender as EvraNex;
             var grid = view.Grid;

@@ -1166,7 +1166,7 @@ namespace FenraTo.DayToDay
             if (DeCompressor.ErrorHandle(e.Error, string.Empty))
             {
                 ConfirmationWindow confirm = new ConfirmationWindow("Would you Wish To Download the Csv file ?", "Confirmation Window");
-                confirm.WorkDone += new ConfirmationWindow.WorkDoneEventHandler((paraFlag) =>
+                confirm.WorkDone += new FenraTo.Common.ConfirmationWindow.WorkDoneEventHandler((paraFlag) =>
                     {
 
                         if (paraFlag)

@@ -280,14 +280,14 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
             }
         }
 
-        void grViewBankReco_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        void grViewBankReco_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (e.KeyEventArgs.Key == Key.Tab)
             {
                 grviewBankStatement.Focus();
             }
         }
-        void grviewBankStatement_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        void grviewBankStatement_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (e.KeyEventArgs.Key == Key.Tab)
             {

@@ -115,7 +115,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
         }
 
-        private void grVwAutoVouch_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void grVwAutoVouch_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (e.KeyEventArgs.Key == Key.Space)
             {
@@ -737,7 +737,7 @@ namespace FenraTo.DayToDay.CBPayment
                     leCashBank.SelectedIndexChanged += new RoutedEventHandler(leCashBank_SelectedIndexChanged);
 
                     grVwAutoVouch.CellValueChanged += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grVwAutoVouch_CellValueChanged);
-                    grVwAutoVouch.PreviewKeyPressed += new EventHandler<PreviewKeyPressedArgs>(grVwAutoVouch_PreviewKeyPressed);
+                    grVwAutoVouch.PreviewKeyPressed += new EventHandler<AppControls.PreviewKeyPressedArgs>(grVwAutoVouch_PreviewKeyPressed);
                     cboClear.SelectedIndexChanged += new RoutedEventHandler(cboClear_SelectedIndexChanged);
                 }
             }
@@ -768,7 +768,7 @@ namespace FenraTo.DayToDay.CBPayment
             leSeries.SelectedIndexChanged -= new RoutedEventHandler(leSeries_SelectedIndexChanged);
             leCashBank.SelectedIndexChanged -= new RoutedEventHandler(leCashBank_SelectedIndexChanged);
             grVwAutoVouch.CellValueChanged -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grVwAutoVouch_CellValueChanged);
-            grVwAutoVouch.PreviewKeyPressed -= new EventHandler<PreviewKeyPressedArgs>(grVwAutoVouch_PreviewKeyPressed);
+            grVwAutoVouch.PreviewKeyPressed -= new EventHandler<AppControls.PreviewKeyPressedArgs>(grVwAutoVouch_PreviewKeyPressed);
             cboClear.SelectedIndexChanged -= new RoutedEventHandler(cboClear_SelectedIndexChanged);
             dtpVchrDt.Validate -= new DevExpress.Xpf.Editors.Validation.ValidateEventHandler(dtpVchrDt_LostFocus);
 

@@ -147,7 +147,7 @@ namespace FenraTo.DayToDay.CBPayment
           this.colCrAmount.AllowEditing = DefaultBoolean.False;
           this.lcErrorOccured = true;
           this.IsLoading = false;
-          MessageHelper.Show(e.p_msg.Substring(3), "Message Box", true, (Control) this.grAutoCashBank, this.grAutoCashBank.Columns["AcCode"]);
+          MessageHelper.Show(e.p_msg.Substring(3), "Message Box", true, this.grAutoCashBank, this.grAutoCashBank.Columns["AcCode"]);
         }
         else
         {
@@ -361,14 +361,14 @@ namespace FenraTo.DayToDay.CBPayment
         if (this.lcMode == "DEL")
           return;
         if (string.IsNullOrWhiteSpace(cellValue1))
-          MessageHelper.Show("Account Code Cannot be Empty", "Message", true, (Control) this.grAutoCashBank, this.grAutoCashBank.Columns["AcCode"]);
+          MessageHelper.Show("Account Code Cannot be Empty", "Message", true, this.grAutoCashBank, this.grAutoCashBank.Columns["AcCode"]);
         else if (cellValue3 == "Dr" && cellValue4 == 0.0)
-          MessageHelper.Show("Payment Debit amount should be greater than Zero", "Message", true, (Control) this.grAutoCashBank, this.grAutoCashBank.Columns["DrAmount"]);
+          MessageHelper.Show("Payment Debit amount should be greater than Zero", "Message", true, this.grAutoCashBank, this.grAutoCashBank.Columns["DrAmount"]);
         else if (cellValue3 == "Cr" && cellValue5 == 0.0)
-          MessageHelper.Show("Payment Credit amount should be greater than Zero", "Message", true, (Control) this.grAutoCashBank, this.grAutoCashBank.Columns["CrAmount"]);
+          MessageHelper.Show("Payment Credit amount should be greater than Zero", "Message", true, this.grAutoCashBank, this.grAutoCashBank.Columns["CrAmount"]);
         else if (this.lcCode == "BANKACCTS" || this.lcCode == "CASH")
         {
-          MessageHelper.Show("Contra Entry cannot contain multiple Voucher Details", "Message", true, (Control) this.grAutoCashBank, this.grAutoCashBank.Columns["AcCode"]);
+          MessageHelper.Show("Contra Entry cannot contain multiple Voucher Details", "Message", true, this.grAutoCashBank, this.grAutoCashBank.Columns["AcCode"]);
         }
         else
         {

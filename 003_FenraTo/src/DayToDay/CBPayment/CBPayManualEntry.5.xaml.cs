@@ -29,7 +29,7 @@ namespace FenraTo.DayToDay.CBPayment
     {
         #region GridControl
 
-        private void grvwAutoCashBank_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void grvwAutoCashBank_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             try
             {

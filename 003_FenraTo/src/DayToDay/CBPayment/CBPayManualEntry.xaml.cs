@@ -199,7 +199,7 @@ namespace FenraTo.DayToDay.CBPayment
             grvwAutoCashBank.ShowingEditor += grvwAutoCashBank_ShowingEditor;
             grvwAutoCashBank.CellValueChanging += grvwAutoCashBank_CellValueChanging;
             grvwAutoCashBank.CellValueChanged += new CellValueChangedEventHandler(grvwAutoCashBank_CellValueChanged);
-            grvwAutoCashBank.PreviewKeyPressed += new EventHandler<PreviewKeyPressedArgs>(grvwAutoCashBank_PreviewKeyPressed);
+            grvwAutoCashBank.PreviewKeyPressed += new EventHandler<AppControls.PreviewKeyPressedArgs>(grvwAutoCashBank_PreviewKeyPressed);
 
             chkAutoVoucher.Validate += new ValidateEventHandler(chkAutoVoucher_LostFocus);
             SelCri = new List<GetMarRiskMonitor>();

@@ -52,7 +52,7 @@ namespace FenraTo.DayToDay.CBPayment
         private MyCrocine txtPrchs;
         private MyCrocine txtSale;
         private DevExpress.Xpf.LayoutControl.LayoutGroup lyoutGrid;
-        private DevExpress.Xpf.Grid.GridControl grAutoCashBank;
+        internal DevExpress.Xpf.Grid.GridControl grAutoCashBank;
         private DevExpress.Xpf.Grid.GridColumn colAcCode;
         private DevExpress.Xpf.Grid.GridColumn colAcName;
         private DevExpress.Xpf.Grid.GridColumn colDrCr;

@@ -475,7 +475,7 @@ namespace FenraTo.DayToDay.CBReceipt
             CurrentNarration = ((ButtonEdit)sender).Text;
         }
 
-        private void grvwAutoCashBank_PreviewKeyPressed(System.Object sender, PreviewKeyPressedArgs e)
+        private void grvwAutoCashBank_PreviewKeyPressed(System.Object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (e.KeyEventArgs.Key == Key.Escape)
                 leSeries.Focus();

@@ -315,7 +315,7 @@ namespace FenraTo.DayToDay.CBReceipt
                 // If the call fails, CellValChanged is reset so that the next column change can
                 // trigger validation again.
                 CellValChanged = false;
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
     }

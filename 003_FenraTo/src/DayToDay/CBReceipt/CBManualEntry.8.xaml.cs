@@ -36,7 +36,7 @@ namespace FenraTo.DayToDay.CBReceipt
         private MyCrocine txtPrchs;
         private MyCrocine txtSale;
         private LayoutGroup lyoutGrid;
-        private GridControl grAutoCashBank;
+        internal GridControl grAutoCashBank;
         private GridColumn colAcName;
         private GridColumn colDrCr;
         private LookUpEditSettings leBankName;

@@ -217,7 +217,7 @@ namespace FenraTo.DayToDay.CBReceipt
             grvwAutoCashBank.CellValueChanged += new CellValueChangedEventHandler(grvwAutoCashBank_CellValueChanged);
             grAutoCashBank.CurrentColumnChanged += new CurrentColumnChangedEventHandler(grAutoCashBank_CurrentColumnChanged); 
 
-            grvwAutoCashBank.PreviewKeyPressed += new EventHandler<PreviewKeyPressedArgs>(grvwAutoCashBank_PreviewKeyPressed);
+            grvwAutoCashBank.PreviewKeyPressed += new EventHandler<AppControls.PreviewKeyPressedArgs>(grvwAutoCashBank_PreviewKeyPressed);
 
             txtAmount.Validate += new DevExpress.Xpf.Editors.Validation.ValidateEventHandler(txtAmount_Validate);
             chkAutoVoucher.Validate += new DevExpress.Xpf.Editors.Validation.ValidateEventHandler(chkAutoVoucher_Validate);

@@ -885,7 +885,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                 return false;
         }
 
-        void viewAllocateDetails_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        void viewAllocateDetails_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             EvraNex view = sender as EvraNex;
             GridControl grid = view.Grid;

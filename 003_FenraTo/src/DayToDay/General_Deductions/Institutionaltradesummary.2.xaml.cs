@@ -92,7 +92,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception lEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lEx.Message, lEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(lEx.Message, lEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -152,7 +152,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception lEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lEx.Message, lEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(lEx.Message, lEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 EnableDisableButtons(true, false);
             }
         }
@@ -201,7 +201,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception lEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lEx.Message, lEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(lEx.Message, lEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 IsLoading = false;
                 EnableControls();
                 EnableDisableButtons(true, true);
@@ -298,7 +298,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception lEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lEx.Message, lEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(lEx.Message, lEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -528,7 +528,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception loEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -547,7 +547,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception loEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -564,7 +564,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception loEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -582,7 +582,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception loEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -615,7 +615,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception loEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -669,7 +669,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception lsEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(lsEx.Message, lsEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(lsEx.Message, lsEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         private void GetSelectedSettle()
@@ -709,7 +709,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception loEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -742,7 +742,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception loEx)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion PopupCal

@@ -389,7 +389,7 @@ namespace FenraTo.DayToDay.General_Deductions
         {
             try
             {
-                objService.getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objService_getSettlementDetailsCompleted);
+                objService.getSettlementDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objService_getSettlementDetailsCompleted);
 
                 // The list is replaced before decoding, so ValidateControls sees the new result,
                 // or an empty one, rather than the previous date's list.

@@ -494,7 +494,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     btnbasic.EnableButton(ButtonType.EXCEL, false);
 
                     ConfirmationWindow lcConf = new ConfirmationWindow("Would you Wish To Download the File ?", "Confirmation Window");
-                    lcConf.WorkDone += new FenraTo.Common.ConfirmationWindow.WorkDoneEventHandler(delegate(object o, DialogResult result)
+                    lcConf.WorkDone += new FenraTo.Common.ConfirmationWindow.WorkDoneEventHandler(delegate(bool completedWork)
                     {
                     });
                     lcConf.Show();

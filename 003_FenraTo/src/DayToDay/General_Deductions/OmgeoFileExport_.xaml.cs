@@ -183,7 +183,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 this.IsLoading = false;
             }
         }
@@ -223,7 +223,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 this.IsLoading = false;
             }
         }
@@ -265,7 +265,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void ChangeThemeColor()
@@ -339,7 +339,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -372,7 +372,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 this.IsLoading = false;
             }
         }
@@ -417,7 +417,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 this.IsLoading = false;
             }
         }
@@ -514,7 +514,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         void loOmgeo_GetBlockOmgeoCompleted(object sender, GetBlockOmgeoCompletedEventArgs e)
@@ -574,7 +574,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 this.IsLoading = false;
             }
         }
@@ -601,7 +601,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion

@@ -47,7 +47,7 @@ namespace FenraTo.DayToDay.General_Deductions.HoldingTransaction
         #region Event Service
         private void _AddonService_getClientlisttableCompleted(object sender, FenraTo.AddonProxy.getClientlisttableCompletedEventArgs e)
         {
-            _AddonService.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
+            _AddonService.getClientlisttableCompleted -= new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
             search.GridControl.ShowLoadingPanel = false;
 
             List<ListContainer> loDSet = null;
@@ -310,7 +310,7 @@ namespace FenraTo.DayToDay.General_Deductions.HoldingTransaction
 
                     _AddonService = ServiceFactory.CreateAddonServiceClient();
 
-                    _AddonService.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
+                    _AddonService.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
                     _AddonService.getClientlisttableAsync(iStart, iEnd, sCondition, sParameter, sOrder, sHaving, sAccType, "ClientOkButton");
                     IsLoading = true;
                     grdPldge.ItemsSource = null;
@@ -389,13 +389,13 @@ namespace FenraTo.DayToDay.General_Deductions.HoldingTransaction
                     sOrder = " And (ascii(substr(fibsacct, 1,1)) < 65 or ascii(substr(fibsacct, 1,1)) > 90) and Ldfibs.Fibstype='Income' )";
                 else
                     sOrder = sOrder + " and Ldfibs.Fibstype='Income' And fibsacct = '" + srt.Replace("'", "''") + "' ";
-                _AddonService.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
+                _AddonService.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
                 _AddonService.getClientlisttableAsync(iStart, iEnd, sCondition, sParameter, sOrder, sHaving, CurrentCompany.BackEnd, "ClientSearch");
                 search.GridControl.ShowLoadingPanel = true;
             }
             if (srt == "Refresh")
             {
-                _AddonService.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
+                _AddonService.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
                 _AddonService.getClientlisttableAsync(iStart, iEnd, sCondition, sParameter, sOrder, sHaving, CurrentCompany.BackEnd, "ClientSearch");
                 search.GridControl.ShowLoadingPanel = true;
             }
@@ -427,7 +427,7 @@ namespace FenraTo.DayToDay.General_Deductions.HoldingTransaction
                 string sAccType = "Oracle";
 
                 _AddonService = ServiceFactory.CreateAddonServiceClient();
-                _AddonService.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
+                _AddonService.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
                 _AddonService.getClientlisttableAsync(iStart, iEnd, sCondition, sParameter, sOrder, sHaving, sAccType, "ClientLostFcs");
                 IsLoading = true;
             }
@@ -456,7 +456,7 @@ namespace FenraTo.DayToDay.General_Deductions.HoldingTransaction
             }
             if (_AddonService != null)
             {
-                _AddonService.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
+                _AddonService.getClientlisttableCompleted -= new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
                 _AddonService.Abort();
                 _AddonService = null;
             }
