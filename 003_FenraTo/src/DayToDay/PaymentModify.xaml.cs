@@ -285,7 +285,7 @@ namespace FenraTo.DayToDay {
                 // The file name is, for example, "Change Request Modify" followed by a new GUID
                 // and ".txt". The GUID keeps concurrent uploads from overwriting each other.
                 this.lcXmlFileName = ModuleName + System.Guid.NewGuid().ToString() + ".txt";
-                var ssSource = Client.Serialize(_Details);
+                var ssSource = ServerSerialization.Client.Serialize(_Details);
                 byte[] binbuffer = DeCompressor.GetCompressedByteArray(ssSource);
                 // Each save builds a new Uploader. Its handlers are removed in the callbacks and
                 // in Dispose.

@@ -87,7 +87,7 @@ namespace FenraTo.DayToDay.CBPayment
 
         private bool CommandPrint()
         {
-            if (jiq != null) jiq(this, new EventArgs());
+            if (OpenPrintWindow != null) OpenPrintWindow(this, new EventArgs());
             return true;
         }
 
@@ -259,7 +259,7 @@ namespace FenraTo.DayToDay.CBPayment
                     }
                     if (dtpVchrDt != null && e.UpdateSource == UpdateEditorSource.LostFocus)
                     {
-                        if (!string.IsNullOrWhiteSpace(dtpVchrDt.DisplayText) && dtpVchrDt.DisplayText.Trim().IsDate()) JVDateCheck();
+                        if (!string.IsNullOrWhiteSpace(dtpVchrDt.DisplayText) && CommonMethod.IsDate(dtpVchrDt.DisplayText.Trim())) JVDateCheck();
                         else AppControls.MessageHelper.Show("Please Enter the valid Date", "Message", dtpVchrDt);                        
                     }
                 }

@@ -283,7 +283,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
 
             loBrowse22 = null;
-            jiq = null;
+            OpenPrintWindow = null;
             listProduct= null;
             lcFinyear = null;
             tcSubString = null;

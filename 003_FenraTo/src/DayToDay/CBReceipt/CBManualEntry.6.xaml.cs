@@ -111,8 +111,8 @@ namespace FenraTo.DayToDay.CBReceipt
 
         private Boolean CommandPrint()
         {
-            if (jqe != null)
-                jqe(this, new EventArgs());
+            if (OpenPrintWindow != null)
+                OpenPrintWindow(this, new EventArgs());
             return true;
         }
 

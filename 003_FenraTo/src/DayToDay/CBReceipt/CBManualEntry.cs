@@ -178,7 +178,7 @@ namespace FenraTo.DayToDay.CBReceipt
                 // ValMember picks a bank record. It is accepted when it belongs to this row's
                 // client, or when third-party cheques are allowed. The row needs an account code
                 // before any bank is taken.
-                BankDetails ldrBankdetl = BankNameSC.Where(i => i.ValMember == Convert.ToInt32(e.Value)).FirstOrDefault();
+                BankDetails ldrBankdetl = BankNameSC.Where(i => i.ValMember == Convert.ToString(e.Value)).FirstOrDefault();
                 //Check if Account no exists with client code
                 if (ldrBankdetl != null && !string.IsNullOrWhiteSpace(loBrowse22[e.RowHandle].AcCode) && (ldrBankdetl.ClientCode == loBrowse22[e.RowHandle].AcCode.Trim() || ThirdpartychqAccept))
                 {
@@ -209,7 +209,7 @@ namespace FenraTo.DayToDay.CBReceipt
                 // A hand-edited account number is put back to the one stored for the bank record
                 // whose ValMember equals the entered value. The number can only change through the
                 // bank selection.
-                BankDetails ldrBankdetl = BankNameSC.Where(i => i.ValMember == Convert.ToInt32(e.Value)).First();
+                BankDetails ldrBankdetl = BankNameSC.Where(i => i.ValMember == Convert.ToString(e.Value)).First();
                 loBrowse22[e.RowHandle].Account = ldrBankdetl.Account;
                 grAutoCashBank.SetCellValue(e.RowHandle, colAcNo.FieldName, ldrBankdetl.Account);
                 AppControls.MessageHelper.Show("You cannot change the Bank Account Number");
@@ -437,7 +437,7 @@ namespace FenraTo.DayToDay.CBReceipt
                 grvwIndFirmBal = null;
             }
 
-            jqe = null;
+            OpenPrintWindow = null;
 
             loBrowse22 = null;
             tcSubString = lcVoucherNo = lcCode = lcMode = lcString = lcSeriesBrCode =

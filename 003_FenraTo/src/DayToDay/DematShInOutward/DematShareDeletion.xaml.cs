@@ -387,7 +387,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                     else
                         lcXmlFileName = "DematShareDeletion" + Guid.NewGuid().ToString() + ".zip";
 
-                    byte[] lcU = Client.Serialize(lstSave);
+                    byte[] lcU = ServerSerialization.Client.Serialize(lstSave);
                     byte[] lcB = DeCompressor.GetCompressedByteArray(lcU);
                     //Uploading Compressed File
                     objUploader = new Uploader(lcXmlFileName, lcB);

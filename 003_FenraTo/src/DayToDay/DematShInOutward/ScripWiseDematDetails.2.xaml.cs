@@ -180,7 +180,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                         // The settlement header and the allocation rows are serialized and
                         // compressed together and go to the server as one uploaded file. The
                         // server then processes them under that file's name.
-                        byte[] uploadData = Client.Serialize(paramAndACDetails);
+                        byte[] uploadData = ServerSerialization.Client.Serialize(paramAndACDetails);
                         byte[] compressed = DeCompressor.GetCompressedByteArray(uploadData);
                         var r = new Random();
                         // The file name is a random number from 1 to 999999 followed by the UTC

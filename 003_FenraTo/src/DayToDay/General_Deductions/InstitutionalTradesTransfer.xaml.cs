@@ -1662,7 +1662,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 lotdstringarray.Add(new StringArr { strArr = lcOptiontype });
                 lotdstringarray.Add(new StringArr { IntArr = lnProductcode });
                 lotdstringarray.Add(new StringArr { doublearr = lnExLotqty });
-                byte[] Storearr = Client.Serialize(lotdstringarray);
+                byte[] Storearr = ServerSerialization.Client.Serialize(lotdstringarray);
                 // A random file name keeps saves from different users or windows from overwriting
                 // each other's upload.
                 string lcXmlFileName = Guid.NewGuid().ToString() + ".txt";

@@ -391,6 +391,15 @@ namespace FenraTo.DayToDay.General_Deductions
                 IsLoading = false;
             }
         }
+        // Closes the child window once the user confirms; gcClose is cleared so _Closing lets it go.
+        private void CloseWindow(bool completedWork)
+        {
+            if (completedWork && dxZoom != null)
+            {
+                gcClose = false;
+                dxZoom.Close();
+            }
+        }
         // Closing
         private void _Closing(object sender, System.ComponentModel.CancelEventArgs e)
         {
@@ -418,7 +427,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     if (gcClose)
                     {
                         ConfirmationWindow cwd = new ConfirmationWindow("Do You Wish To Close the Window ?", "Confirmation Window");
-                        cwd.WorkDone += new ConfirmationWindow.WorkDoneEventHandler(CloseWindow);
+                        cwd.WorkDone += new FenraTo.Common.ConfirmationWindow.WorkDoneEventHandler(CloseWindow);
                         cwd.Show();
                     }
                 }

@@ -283,7 +283,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 // whatever value was loaded earlier is saved again.
                 if (!string.IsNullOrWhiteSpace(cboExchangeBooktype2.Text))
                     _benoperation.tcsettelementex2 = ((List<getSettlementMaster>)cboExchangeBooktype2.ItemsSource).Where(obj => obj.NSelect).ToList();
-                byte[] newContents = Client.Serialize(_benoperation);
+                byte[] newContents = ServerSerialization.Client.Serialize(_benoperation);
                 // Defaults are stored under the fixed key "brexpindfl2541" whichever report is
                 // open, and FillSetting reads from the same key.
                 new CommonAsyncMethods().SaveDefSetting("brexpindfl2541", newContents);
@@ -324,7 +324,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     if ((lstContainer.Count == 1) && lstContainer[0] != null)
                         if (lstContainer[0].ListItem != null)
                         {
-                            _benoperation = Client.Deserialize(lstContainer[0].ListItem) as Model.benoperation;
+                            _benoperation = ServerSerialization.Client.Deserialize(lstContainer[0].ListItem) as Model.benoperation;
                             AssignSetting();
                         }
                 }

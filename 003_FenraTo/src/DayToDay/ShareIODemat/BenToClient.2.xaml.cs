@@ -214,8 +214,8 @@ namespace FenraTo.DayToDay.ShareIODemat
                 // The settings object is serialized inside the LayoutSC wrapper, then compressed
                 // as a whole before upload. The server side is expected to undo the same two
                 // layers.
-                _LayoutSC.LayoutStream = Client.Serialize(_benoperation);
-                Byte[] Array = Client.Serialize(_LayoutSC);
+                _LayoutSC.LayoutStream = ServerSerialization.Client.Serialize(_benoperation);
+                Byte[] Array = ServerSerialization.Client.Serialize(_LayoutSC);
                 byte[] zipFileBytes = DeCompressor.GetCompressedByteArray(Array);
                 Random rnd = new Random();
                 // The file name joins a random number from 1 to 999999 with the UTC time of day

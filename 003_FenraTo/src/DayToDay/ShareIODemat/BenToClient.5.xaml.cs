@@ -146,7 +146,7 @@ namespace FenraTo.DayToDay.ShareIODemat
 
                 if (_list[1].ListItem != null && _list[1].ListItem.Length > 0)
                 {
-                    _benoperation = Client.Deserialize(_list[1].ListItem) as benoperation;
+                    _benoperation = ServerSerialization.Client.Deserialize(_list[1].ListItem) as benoperation;
                     AssignSetting();
                 }
             }

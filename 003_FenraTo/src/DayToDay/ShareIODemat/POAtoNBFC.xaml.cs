@@ -326,7 +326,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     if (bRet)
                     {
                         IsLoading = true;
-                        byte[] bInput = Client.Serialize(lstData);
+                        byte[] bInput = ServerSerialization.Client.Serialize(lstData);
                         byte[] bInput1 = DeCompressor.GetCompressedByteArray(bInput);
 
                         string strFileName = "POAtoNBFC.txt";
