@@ -532,7 +532,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                     }
                     catch (Exception ex)
                     {
-                        LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                        FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                     }
                 };
                 IsLoading = true;
@@ -575,7 +575,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             catch (Exception ex)
             {
                 this.IsLoading = false;
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -618,7 +618,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                     }
                     catch (Exception ex)
                     {
-                        LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                        FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                     }
                 },
                 Title = "Select Dp Code/ID"
@@ -858,7 +858,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 }
                 catch (Exception ex)
                 {
-                    LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                    FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                     this.IsLoading = false;
                 }
             }
@@ -901,7 +901,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -966,7 +966,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             catch (Exception ex)
             {
                 this.IsLoading = false;
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1009,7 +1009,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             {
                 this.IsLoading = false;
                 this.Dispatcher.BeginInvoke(() => this.dttrasdate.Focus());
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1039,7 +1039,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             {
                 this.IsLoading = false;
                 this.Dispatcher.BeginInvoke(() => this.dttrasdate.Focus());
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -1298,7 +1298,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         void clientGridUDS()
@@ -1338,7 +1338,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1360,7 +1360,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1376,7 +1376,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1403,7 +1403,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion
@@ -1720,7 +1720,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                         }
                         catch (Exception ex)
                         {
-                            LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                            FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                         }
                     };
                     this.IsLoading = true;
@@ -1729,7 +1729,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         void validateQty(double? qty)
@@ -1854,7 +1854,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion        

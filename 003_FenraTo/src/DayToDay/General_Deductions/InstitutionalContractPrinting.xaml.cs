@@ -124,7 +124,7 @@ namespace FenraTo.DayToDay.General_Deductions {
                 return true;
             };
 
-            btnBasic.EnableButton(ButtonType.Print, true);
+            btnBasic.EnableButton(AppControls.ButtonType.Print, true);
         }
 
         private void Getdownload() {
@@ -139,7 +139,7 @@ namespace FenraTo.DayToDay.General_Deductions {
         /// while one is running. The completion handlers turn it back on.
         /// </summary>
         private void EnableDisablecontrols(bool lbEnable) {
-            btnBasic.EnableButton(ButtonType.Print, false);
+            btnBasic.EnableButton(AppControls.ButtonType.Print, false);
             ctxtFilename.IsEnabled = lbEnable;
             ctxtSpecialmessage.IsEnabled = lbEnable;
             ntxtPaperlength.IsEnabled = lbEnable;
@@ -499,7 +499,7 @@ namespace FenraTo.DayToDay.General_Deductions {
                 if (cboOutPut.Text.Equals("Contract Number Generation")) {
                     
                     if (DeCompressor.ErrorHandle(e.Error, "", null, "")) {
-                        btnBasic.EnableButton(ButtonType.Print, true);
+                        btnBasic.EnableButton(AppControls.ButtonType.Print, true);
                         AppControls.ErrorWindow.Result res = AppControls.MessageHelper.Show("Contract Number is generated successfully");
                         // After the user confirms, STP export opens if requested. Otherwise a zoom
                         // host window, if one was given, is closed.
@@ -584,7 +584,7 @@ namespace FenraTo.DayToDay.General_Deductions {
                     {
                         this.IsLoading = false;
                     }
-                    btnBasic.EnableButton(ButtonType.Print, true);
+                    btnBasic.EnableButton(AppControls.ButtonType.Print, true);
                 }
                 else if (cboOutPut.Text.Equals("PDF") || cboOutPut.Text.Equals("Client Wise PDF"))
                 {
@@ -639,7 +639,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception ex) {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
-                btnBasic.EnableButton(ButtonType.Print, true);
+                btnBasic.EnableButton(AppControls.ButtonType.Print, true);
                 this.IsLoading = false;
             }
         }

@@ -231,7 +231,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                 // Errors are only written to the log and no message is shown, so the user sees no
                 // completion message and no error.
                 IsLoading = false;
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 

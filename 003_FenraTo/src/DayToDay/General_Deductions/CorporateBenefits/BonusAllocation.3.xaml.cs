@@ -322,7 +322,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             {
                 // Any exception is only logged; controls and buttons are re-enabled so the screen
                 // is not left locked, and no message is shown to the user.
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
                 EnableDisableControl(true);
                 EnableDisablebuttons(true, false, false, true, true);
                 IsLoading = false;
@@ -491,7 +491,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             }
             catch (Exception exp)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
                 IsLoading = false;
                 EnableDisableControl(true);
                 // The buttons restored here differ from the ones restored after a refresh failure,

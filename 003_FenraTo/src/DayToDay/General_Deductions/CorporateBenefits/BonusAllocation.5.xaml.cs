@@ -235,7 +235,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                 // user can try again.
                 IsLoading = false;
                 EnableDisablebuttons(false, false, false, true, false);
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -273,7 +273,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             }
             catch (Exception ex)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -370,7 +370,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             {
                 // The failure is logged, and the controls are re-enabled so that the upload can be
                 // retried.
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 IsLoading = false;
                 EnableDisableControl(true);
                 EnableDisablebuttons(false, true, true, true, false);

@@ -68,7 +68,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             }
             catch (Exception _e)
             {
-                LDErrorWriter.LDErrorWriter.WriteToErrorLog(_e.Message, _e.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(_e.Message, _e.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 EnableDisablebuttons(false, true, true, true, false);
             }
 

@@ -595,7 +595,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             }
             else
             {
-                MessageBox.Show("Please Select the Office Account!", gcApplicationName, MessageBoxButton.OK, MessageBoxImage.Warning);
+                MessageBox.Show("Please Select the Office Account!", gcApplicationName, MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning);
                 loWindow.Close();
                 return;
             }
@@ -620,7 +620,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                 }
                 else
                 {
-                    MessageBox.Show("Please Select the Scrip!", gcApplicationName, MessageBoxButton.OK, MessageBoxImage.Warning);
+                    MessageBox.Show("Please Select the Scrip!", gcApplicationName, MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning);
                     loWindow.Close(); return;
                 }
             }
@@ -654,7 +654,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             }
             else
             {
-                MessageBox.Show("Please Select the Office Account!", gcApplicationName, MessageBoxButton.OK, MessageBoxImage.Warning);
+                MessageBox.Show("Please Select the Office Account!", gcApplicationName, MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning);
                 loWindow.Close(); return;
             }
             string lstrScrip = string.Empty;
@@ -686,7 +686,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                 }
                 else
                 {
-                    MessageBox.Show("Please Select the Scrip!", gcApplicationName, MessageBoxButton.OK, MessageBoxImage.Warning);
+                    MessageBox.Show("Please Select the Scrip!", gcApplicationName, MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning);
                     loWindow.Close(); return;
                 }
             }
@@ -854,7 +854,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             }
             else
             {
-                MessageBox.Show("Choose a Proper Office Account.....", gcApplicationName, MessageBoxButton.OK, MessageBoxImage.Information);
+                MessageBox.Show("Choose a Proper Office Account.....", gcApplicationName, MessageBoxButton.OK, System.Windows.MessageBoxImage.Information);
                 return;
             }
             
