@@ -2,6 +2,7 @@ using AppControls;
 using Model;
 using TalteTra;
 using DevExpress.Xpf.Grid;
+using DevExpress.Xpf.Editors.Settings;
 using System;
 using System.Linq;
 using System.Windows;

@@ -47,14 +47,14 @@ namespace FenraTo.DayToDay.CBPayment
                 lcStreamReader = new StreamReader(lcStream);
 
                 XElement root = XDocument.Load(lcStreamReader).Root;
-                loPCSpanTotal = new List<tblOssettle>();
+                loPCSpanTotal = new List<MarRiskMonitor.tblOssettle>();
 
                 // Keeps only rows whose trimmed CSCRIPCODE is "PCSPAN". A row without CSCRIPCODE,
                 // or without one of the numeric elements cast to double, throws, so the whole load
                 // fails. A missing string element falls back to "Default Name".
                 loPCSpanTotal = (from xmldata in root.Descendants("tblOssettle")
                                  where Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Trim() == "PCSPAN"
-                                 select new tblOssettle
+                                 select new MarRiskMonitor.tblOssettle
                                  {
                                      ClientCode = (string)xmldata.Element("CCLIENTCODE") ?? "Default Name",
                                      ScripCode = (string)xmldata.Element("CSCRIPCODE") ?? "Default Name",
@@ -104,14 +104,14 @@ namespace FenraTo.DayToDay.CBPayment
                 lcStreamReader = new StreamReader(lcStream);
 
                 XElement root = XDocument.Load(lcStreamReader).Root;
-                loOsSettlement = new List<tblOssettle>();
+                loOsSettlement = new List<MarRiskMonitor.tblOssettle>();
 
                 // Rows whose scrip code starts with "*" and the PCSPAN row are left out, so PCSPAN
                 // is counted only in PCSpanTotal. The "*" test is not trimmed. An empty CSCRIPCODE
                 // makes Substring throw, and the catch returns null.
                 loOsSettlement = (from xmldata in root.Descendants("tblOssettle")
                                   where Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Substring(0,1) != "*" && Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Trim() != "PCSPAN"
-                                  select new tblOssettle
+                                  select new MarRiskMonitor.tblOssettle
                                   {
                                       ClientCode = (string)xmldata.Element("CCLIENTCODE") ?? "Default Name",
                                       ScripCode = (string)xmldata.Element("CSCRIPCODE") ?? "Default Name",
