@@ -414,7 +414,7 @@ namespace FenraTo.DayToDay
                         // Only the first letter of the transaction type's display text is sent as
                         // its code.
                         loWebSrv.UpdateClDailytraneditAsync(totalFooter.CEXCHCODE, totalFooter.CBOOKTYPECODE,
-                                                            totalFooter.NSETTLEMENT, lcXmlFileName, cboTransType.DisplayText.Substring(0, 1),
+                                                            Convert.ToInt32(totalFooter.NSETTLEMENT), lcXmlFileName, cboTransType.DisplayText.Substring(0, 1),
                                                             Convert.ToString(totalFooter.cClearexchcode), Convert.ToString(totalFooter.cClearbooktypecode), Convert.ToInt32(totalFooter.nClearvallan));
                     }
                 }
