@@ -111,8 +111,8 @@ namespace FenraTo.DayToDay.CBReceipt
 
         private Boolean CommandPrint()
         {
-            if (jqe != null)
-                jqe(this, new EventArgs());
+            if (OpenPrintWindow != null)
+                OpenPrintWindow(this, new EventArgs());
             return true;
         }
 
@@ -475,7 +475,7 @@ namespace FenraTo.DayToDay.CBReceipt
             CurrentNarration = ((ButtonEdit)sender).Text;
         }
 
-        private void grvwAutoCashBank_PreviewKeyPressed(System.Object sender, PreviewKeyPressedArgs e)
+        private void grvwAutoCashBank_PreviewKeyPressed(System.Object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (e.KeyEventArgs.Key == Key.Escape)
                 leSeries.Focus();
