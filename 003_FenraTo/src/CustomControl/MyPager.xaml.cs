@@ -24,6 +24,20 @@ namespace FenraTo.CustomControl
         public int _TotalRec = 0;
         public int _CurrRec= 0;
 
+        /// <summary>Enables the previous-page button (BtnFirst); callers set it from the record position.</summary>
+        public bool IsPreviousEnabled
+        {
+            get { return BtnFirst.IsEnabled; }
+            set { BtnFirst.IsEnabled = value; }
+        }
+
+        /// <summary>Enables the next-page button (BtnLast); callers set it from the record position.</summary>
+        public bool IsNextEnabled
+        {
+            get { return BtnLast.IsEnabled; }
+            set { BtnLast.IsEnabled = value; }
+        }
+
         /// <summary>
         /// The change callback reapplies sizes and label layout each time PagerSize is set.
         /// </summary>

@@ -219,7 +219,7 @@ namespace FenraTo.CustomControl
             }
 
             navCrudOK.OkFunc = () => { OkClicked(); return true; };
-            navCrud.EnableButton(ButtonType.REFRESH, false);
+            navCrud.EnableButton(AppControls.ButtonType.REFRESH, false);
             EnableButtons(false);
 
 
@@ -261,8 +261,8 @@ namespace FenraTo.CustomControl
                             item.NSelect = true;
                     }
                     cboExchangeBooktype.ItemsSource = _listSettlementEntity;
-                    navCrud.EnableButton(ButtonType.REFRESH, true);
-                    navCrudOK.EnableButton(ButtonType.CANCEL, true);
+                    navCrud.EnableButton(AppControls.ButtonType.REFRESH, true);
+                    navCrudOK.EnableButton(AppControls.ButtonType.CANCEL, true);
                     FormatComboString();
                     if (IsDashBoard)
                     {
@@ -276,7 +276,7 @@ namespace FenraTo.CustomControl
                     cboExchangeBooktype.ItemsSource = null;
                     cboExchangeBooktype.Text = string.Empty;
                     EnableButtons(false);
-                    navCrudOK.EnableButton(ButtonType.CANCEL, false);
+                    navCrudOK.EnableButton(AppControls.ButtonType.CANCEL, false);
                 }
             }
             catch (Exception ex)
@@ -299,7 +299,7 @@ namespace FenraTo.CustomControl
                 if (IsDashBoard && e.Error != null && SettlementWiseCodes.UpdateTabIndicator != null)
                     SettlementWiseCodes.UpdateTabIndicator(DashBoardForms.DashBoardPhysFinLedConfir, PageStatus.ERROR);
                 EnableControls(true);
-                navCrudOK.EnableButton(ButtonType.CANCEL, true);
+                navCrudOK.EnableButton(AppControls.ButtonType.CANCEL, true);
                 EnableButtons(true);
                 listClients = new List<getClientlisttable>();
                 if (FenraTo.DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) & FenraTo.DeCompressor.Execute(e.Result, out listClients, false, string.Empty, string.Empty))
@@ -359,7 +359,7 @@ namespace FenraTo.CustomControl
             {
                 objservice.getClientListDetailsCompleted -= new EventHandler<QueryDataProxy.getClientListDetailsCompletedEventArgs>(objservice_getClientListDetailsCompleted);
                 EnableControls(true);
-                navCrudOK.EnableButton(ButtonType.CANCEL, true);
+                navCrudOK.EnableButton(AppControls.ButtonType.CANCEL, true);
                 EnableButtons(true);
 
                 listClients = new List<getClientlisttable>();
@@ -437,7 +437,7 @@ namespace FenraTo.CustomControl
                     FormatComboString();
                 }
                 txtAccCode.IsEnabled = false;
-                navCrud.EnableButton(ButtonType.REFRESH, true);
+                navCrud.EnableButton(AppControls.ButtonType.REFRESH, true);
             }
             catch (Exception ex)
             {
@@ -510,15 +510,15 @@ namespace FenraTo.CustomControl
 
         private void EnableButtons(bool IsTrue)
         {
-            navCrud.EnableButton(ButtonType.FIRST, IsTrue);
-            navCrud.EnableButton(ButtonType.NEXT, IsTrue);
-            navCrud.EnableButton(ButtonType.PREVIOUS, IsTrue);
-            navCrud.EnableButton(ButtonType.LAST, IsTrue);
-            navCrud.EnableButton(ButtonType.AddNew, IsOkClick);
-            navCrud.EnableButton(ButtonType.EditTagging, IsOkClick);
-            navCrud.EnableButton(ButtonType.UpdateStatus, IsOkClick);
-            navCrud.EnableButton(ButtonType.LookUp, IsOkClick);
-            navCrud.EnableButton(ButtonType.FIRST, IsOkClick);
+            navCrud.EnableButton(AppControls.ButtonType.FIRST, IsTrue);
+            navCrud.EnableButton(AppControls.ButtonType.NEXT, IsTrue);
+            navCrud.EnableButton(AppControls.ButtonType.PREVIOUS, IsTrue);
+            navCrud.EnableButton(AppControls.ButtonType.LAST, IsTrue);
+            navCrud.EnableButton(AppControls.ButtonType.AddNew, IsOkClick);
+            navCrud.EnableButton(AppControls.ButtonType.EditTagging, IsOkClick);
+            navCrud.EnableButton(AppControls.ButtonType.UpdateStatus, IsOkClick);
+            navCrud.EnableButton(AppControls.ButtonType.LookUp, IsOkClick);
+            navCrud.EnableButton(AppControls.ButtonType.FIRST, IsOkClick);
         }
         #endregion
 
@@ -834,7 +834,7 @@ namespace FenraTo.CustomControl
 
                     ButtonOkClick(true);
                     EnableControls(false);
-                    navCrudOK.EnableButton(ButtonType.CANCEL, true);
+                    navCrudOK.EnableButton(AppControls.ButtonType.CANCEL, true);
                     tcMainstring = string.Empty;
                     if (cboSorting.Text == "Codewise")
                     {
@@ -880,7 +880,7 @@ namespace FenraTo.CustomControl
                     {
                         ButtonOkClick(true);
                         EnableControls(false);
-                        navCrudOK.EnableButton(ButtonType.CANCEL, true);
+                        navCrudOK.EnableButton(AppControls.ButtonType.CANCEL, true);
                         if (FormType == FormTypeName.PROFILOSSVIEW)
                         {
                             objNotPrfLossFilterCriteria.CashString = PrepareExchangeOption("Sauda");
@@ -980,7 +980,7 @@ namespace FenraTo.CustomControl
                     {
                         ButtonOkClick(true);
                         EnableControls(false);
-                        navCrudOK.EnableButton(ButtonType.CANCEL, false);
+                        navCrudOK.EnableButton(AppControls.ButtonType.CANCEL, false);
                         if (FormType == FormTypeName.PROFILOSSVIEW)
                         {
                             objNotPrfLossFilterCriteria.CashString = PrepareExchangeOption("Sauda") + " and Ldfibs.Oowncode='" + ctxtAccCode.Text.Replace("'", "''") + "'";
@@ -1040,8 +1040,8 @@ namespace FenraTo.CustomControl
                 }
                 else
                 {
-                    navCrud.EnableButton(ButtonType.REFRESH, true);
-                    this.navCrudOK.EnableButton(ButtonType.CANCEL, true);
+                    navCrud.EnableButton(AppControls.ButtonType.REFRESH, true);
+                    this.navCrudOK.EnableButton(AppControls.ButtonType.CANCEL, true);
                 }
             }
             catch (Exception ex)

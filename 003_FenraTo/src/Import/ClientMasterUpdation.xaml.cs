@@ -60,7 +60,7 @@ namespace FenraTo.Import
             }
         }
         DayToDayServiceClient locontract = null;
-        OpenFileDialog objOFD = null;
+        Microsoft.Win32.OpenFileDialog objOFD = null;
         UploadControl UploadVar1 = null;
         TabItem tbiNewTab = null;
         GridControl grdNewGrid = null;
@@ -365,7 +365,7 @@ namespace FenraTo.Import
             if (loClientUpdation == null)
                 return;
 
-            objOFD = new OpenFileDialog();
+            objOFD = new Microsoft.Win32.OpenFileDialog();
             UploadVar1 = new UploadControl();
             objOFD.Multiselect = false;
             UploadedStatus = string.Empty;

@@ -200,7 +200,7 @@ namespace FenraTo.MISReports
                 ccboRiskTemplateCode.Text = "";
                 leCldetails.IsEnabled = false;
                 ccboRiskTemplateCode.IsEnabled = false;
-                crud.SetEnable(ButtonType.Edit, false);
+                crud.SetEnable(AppControls.ButtonType.Edit, false);
                 SaveFlag = "N";
                 chkRecAddClient.IsEnabled = false;
                 btnBasic.IsEnabled = false;
@@ -249,8 +249,8 @@ namespace FenraTo.MISReports
             objService.GetRiskIDCompleted += new EventHandler<GetRiskIDCompletedEventArgs>(obj_GetRiskIDCompleted);
             objService.GetRiskIDAsync();
             
-            crud.SetEnable(ButtonType.Edit, false);
-            crud.SetEnable(ButtonType.Delete, false);
+            crud.SetEnable(AppControls.ButtonType.Edit, false);
+            crud.SetEnable(AppControls.ButtonType.Delete, false);
             ShortCutBind();
             // Region, branch and family lookups start disabled. Changing the selection criteria is
             // the only way to enable them.
@@ -267,8 +267,8 @@ namespace FenraTo.MISReports
                 // and Delete become available whether or not a row was picked.
                 crud.CurrFormState = FormStates.Display;
                 crud.CancelTransaction();
-                crud.SetEnable(ButtonType.Edit, true);
-                crud.SetEnable(ButtonType.Delete, true);
+                crud.SetEnable(AppControls.ButtonType.Edit, true);
+                crud.SetEnable(AppControls.ButtonType.Delete, true);
 
                 if (completedWork)
                 {
@@ -456,7 +456,7 @@ namespace FenraTo.MISReports
                 this.SelectedTabIndex = 0;
                 FetchRecords(CurrentRecordNumber);
 
-                crud.SetEnable(ButtonType.Refresh, false);
+                crud.SetEnable(AppControls.ButtonType.Refresh, false);
                 // This adds another TabHiding handler on every double-click, so after n picks the
                 // handler runs n times.
                 TabControl.TabHiding += new TabControlTabHidingEventHandler(TabControl_TabHiding);
@@ -600,8 +600,8 @@ namespace FenraTo.MISReports
                             // 32767, and the catch below it never sees that throw, because it runs
                             // inside the completion callback.
                             LastRecordNumber = Convert.ToInt16(gcManager.Result[0].PageCount);
-                            crud.SetEnable(ButtonType.Delete, true);
-                            crud.SetEnable(ButtonType.Edit, true);
+                            crud.SetEnable(AppControls.ButtonType.Delete, true);
+                            crud.SetEnable(AppControls.ButtonType.Edit, true);
                             if (RecAddClient)
                             {
                                 AppControls.ExtClass.StartBlink(Flag, imgRClientInfo);
@@ -630,8 +630,8 @@ namespace FenraTo.MISReports
                         else
                         {
                             ClearsText();
-                            crud.SetEnable(ButtonType.Edit, false);
-                            crud.SetEnable(ButtonType.Delete, false);
+                            crud.SetEnable(AppControls.ButtonType.Edit, false);
+                            crud.SetEnable(AppControls.ButtonType.Delete, false);
                             Readonly(true);
 
                             myPager._CurrRec = 0;

@@ -266,8 +266,8 @@ namespace FenraTo.MISReports
                 else if (CurrCRUDState == "Updated") crud.CurrFormState = FormStates.Edit;
                 else if (CurrCRUDState == "Deleted") crud.CurrFormState = FormStates.Delete;
                 crud.CancelTransaction();
-                crud.SetEnable(ButtonType.Search, true);
-                crud.SetEnable(ButtonType.Report, true);
+                crud.SetEnable(AppControls.ButtonType.Search, true);
+                crud.SetEnable(AppControls.ButtonType.Report, true);
             }
         }
         /// <summary>
@@ -315,7 +315,7 @@ namespace FenraTo.MISReports
                 // The transaction is cancelled and Save is disabled only after both service calls
                 // have returned without throwing.
                 crud.CancelTransaction();
-                crud.SetEnable(ButtonType.Save, false);
+                crud.SetEnable(AppControls.ButtonType.Save, false);
                 IsLoading = false;
             }));
         }
@@ -617,7 +617,7 @@ namespace FenraTo.MISReports
         /// </summary>
         private void TabControl_TabHiding(object sender, DevExpress.Xpf.Core.TabControlTabHidingEventArgs e)
         {
-            crud.SetEnable(ButtonType.Print, true);
+            crud.SetEnable(AppControls.ButtonType.Print, true);
         }
         #endregion
         #endregion

@@ -55,7 +55,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         string tcClientname = string.Empty;
         string tcBranchcode = string.Empty;
         string tcCliTransferfile = string.Empty;
-        OpenFileDialog objOFD = null;
+        Microsoft.Win32.OpenFileDialog objOFD = null;
         string lcFieldHeader = string.Empty;
         string lcFieldName = string.Empty;
         string lnColumnWidth = string.Empty;
@@ -703,7 +703,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 }
                 else if (message == ErrorWindow.Result.Yes)
                 {
-                    objOFD = new OpenFileDialog();
+                    objOFD = new Microsoft.Win32.OpenFileDialog();
                     objOFD.Multiselect = false;
                     objOFD.Filter = "All files (*.*)|*.*";
                     if (objOFD.ShowDialog() == true)
@@ -761,7 +761,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             try
             {
 
-                objOFD = new OpenFileDialog();
+                objOFD = new Microsoft.Win32.OpenFileDialog();
                 objOFD.Multiselect = false;
                 objOFD.Filter = "All files (*.*)|*.*";
                 if (objOFD.ShowDialog() == true)

@@ -256,7 +256,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             {
                 if ((OptionType.Equals("brclistats1543") || OptionType.Equals("brclistats2815")) && grConDormantAcc.ItemsSource != null)
                 {
-                    OpenFileDialog ofd = new OpenFileDialog();
+                    Microsoft.Win32.OpenFileDialog ofd = new Microsoft.Win32.OpenFileDialog();
                     ofd.Multiselect = false;
                     ofd.Filter = "CSV|*.csv|TXT|*.txt";
                     if (ofd.ShowDialog() == true)

@@ -302,7 +302,7 @@ namespace FenraTo.SystemSupport.ExportData
         }
         private void btnUploader_Click(object sender, RoutedEventArgs e)
         {
-            var _openFile = new OpenFileDialog { Filter = "(*.*)|*.*", Multiselect = false };
+            var _openFile = new Microsoft.Win32.OpenFileDialog { Filter = "(*.*)|*.*", Multiselect = false };
 
             UploadControl loUploadder = new UploadControl();
             if (_openFile.ShowDialog() == true)
@@ -1003,7 +1003,7 @@ namespace FenraTo.SystemSupport.ExportData
         private void btn_Click(object sender, RoutedEventArgs e)
         {
 
-            var _openFile = new OpenFileDialog { Filter = "All files (*.*)|*.*", Multiselect = false };
+            var _openFile = new Microsoft.Win32.OpenFileDialog { Filter = "All files (*.*)|*.*", Multiselect = false };
             if (_openFile.ShowDialog() == true)
             {
                 this.IsLoading = true;
