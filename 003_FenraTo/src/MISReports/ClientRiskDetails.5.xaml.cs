@@ -296,7 +296,7 @@ namespace FenraTo.MISReports
             // ':' and '.' removed. For example, 4821 and "13:45:02.1234567" give "4821134502123
             // 4567" without the space, plus ".txt".
             fileName = string.Format("{0}{1}", rand.Next(1, 1000000), System.Convert.ToString(DateTime.UtcNow.TimeOfDay).Replace(":", "").Replace(".", "")) + ".txt";
-            Byte[] bytearrca = Client.Serialize(_lstSaveRecClient);
+            Byte[] bytearrca = ServerSerialization.Client.Serialize(_lstSaveRecClient);
             var compressByte = DeCompressor.GetCompressedByteArray(bytearrca);
             // The upload and read-back run later on the UI thread, after CreateFile has returned,
             // so IsLoading stays true until they finish.

@@ -547,7 +547,7 @@ namespace FenraTo.MISReports
             if (_proxy != null)
             {
                 _proxy.Abort();
-                _proxy.getClientDetailsCompleted -= new EventHandler<getClientDetailsCompletedEventArgs>(_proxy_getClientDetailsCompleted);
+                _proxy.getClientDetailsCompleted -= new EventHandler<FenraTo.MISReportProxy.getClientDetailsCompletedEventArgs>(_proxy_getClientDetailsCompleted);
                 _proxy = null;
             }
 
@@ -767,13 +767,13 @@ namespace FenraTo.MISReports
             _proxy = ServiceFactory.CreateMISReportsClient();
             // The handler is removed before it is added. This keeps it attached only once to this
             // proxy instance, so each completion runs the handler one time.
-            _proxy.getClientDetailsCompleted -= new EventHandler<getClientDetailsCompletedEventArgs>(_proxy_getClientDetailsCompleted);
+            _proxy.getClientDetailsCompleted -= new EventHandler<FenraTo.MISReportProxy.getClientDetailsCompletedEventArgs>(_proxy_getClientDetailsCompleted);
             // The checked combo joins the selected display texts with the "," SeparatorString, so
             // splitting on ',' gives one entry per chosen option. The entries must match the case
             // labels in LoadingPan exactly. No display text may contain a comma, or it would be
             // split into two unknown names.
             string[] lcprocessname = cmbSelection.DisplayText.Split(',');
-                _proxy.getClientDetailsCompleted += new EventHandler<getClientDetailsCompletedEventArgs>(_proxy_getClientDetailsCompleted);
+                _proxy.getClientDetailsCompleted += new EventHandler<FenraTo.MISReportProxy.getClientDetailsCompletedEventArgs>(_proxy_getClientDetailsCompleted);
             for (int i = 0; i < lcprocessname.Count(); i++)
             {
                 LoadingPan(lcprocessname[i], true);

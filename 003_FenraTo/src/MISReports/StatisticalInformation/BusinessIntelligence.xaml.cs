@@ -630,7 +630,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             double fundreq = option == "brSEBIInspec2799" || option == "brSEBIInspec2803" ? Convert.ToDouble(txtMinScripVal.Text) : Convert.ToDouble(txtFundReq.Text);
             string pldgecode = string.IsNullOrWhiteSpace(cmbPledgeCode.DisplayText) ? "" : cmbPledgeCode.DisplayText;
             mclient = ServiceFactory.CreateMISReportsClient();
-            mclient.SaveDataCompleted += new EventHandler<SaveDataCompletedEventArgs>(mclient_SaveDataCompleted);
+            mclient.SaveDataCompleted += new EventHandler<FenraTo.MISReportProxy.SaveDataCompletedEventArgs>(mclient_SaveDataCompleted);
             mclient.SaveDataAsync(fromDate, toDate, spanDate, fundreq, lnchkMargine, lnchkClear, pnExcls, mrktDate, Convert.ToDouble(txtMinDrBal.Text), Convert.ToDouble(txtBrFund.Text), totalstockvalue, lnchkFuture, dtFuturedate.DateTime, pldgecode, lnexchange, Convert.ToDouble(txtMinScripVal.Text), lnchkMargin_Cash, lnchkExp_Payout, tcDpCode, tcDpID, option, lcexclnonmtf, POA, poadt);
             return true;
         }

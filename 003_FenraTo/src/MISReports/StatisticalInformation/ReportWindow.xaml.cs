@@ -2266,7 +2266,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 // a second log insert.
                 objUploader.FileUploadCompleted -= objUploader_FileUploadCompletedForInsertMail;
                 FenraTo.DuplexServiceProxy.DuplexServiceClient loWebSrv3 = ServiceFactorySEBI.CreateDuplexServiceClient();
-                loWebSrv3.InsertEmailLogCompleted += new EventHandler<InsertEmailLogCompletedEventArgs>(proxy_InsertEmailLogCompleted);
+                loWebSrv3.InsertEmailLogCompleted += new EventHandler<FenraTo.DuplexServiceProxy.InsertEmailLogCompletedEventArgs>(proxy_InsertEmailLogCompleted);
                 loWebSrv3.InsertEmailLogAsync(e.ItemInfo.Name);
             }
         }

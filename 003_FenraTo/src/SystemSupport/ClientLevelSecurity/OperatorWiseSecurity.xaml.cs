@@ -84,7 +84,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
 
             // The whole list bound to the grid is sent, not only edited rows. Grid edits land in
             // the same objects, because ItemsSource is this list instance.
-            byte[] lcData = Client.Serialize(lstOperator);
+            byte[] lcData = ServerSerialization.Client.Serialize(lstOperator);
             byte[] lcData2 = DeCompressor.GetCompressedByteArray(lcData);
             objUploader = new Uploader(lcXmlFileName, lcData2);
             // The server save starts only from the upload-completed event, so the server never

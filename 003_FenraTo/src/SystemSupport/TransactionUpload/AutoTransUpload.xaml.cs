@@ -1055,7 +1055,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
             }
             InitalizedData();
         }
-        private void dgvwAutoResponse_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        private void dgvwAutoResponse_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             if (tcMnuOptionName == "Auto Trade Upload" && e.KeyEventArgs.Key == Key.F2)
             {
