@@ -919,7 +919,7 @@ namespace FenraTo.MISReports
 
                 // Both exchange outputs are written to the same field, and the settlement number
                 // goes to _settlement.
-                TalteTra.Helper.ExchBookSettle(cboExchangeBooktype, out exch, out exch, out _settlement, "");
+                FenraTo.Helper.ExchBookSettle(cboExchangeBooktype, out exch, out exch, out _settlement, "");
             }
             else
                 cboExchangeBooktype.Text = string.Empty;

@@ -652,14 +652,14 @@ namespace FenraTo.MISReports
                         // above but still shows the full error text, because this check is
                         // case-sensitive.
                         if (gcManager.Error.ToString().Contains("System") || gcManager.Error.ToString().ToUpper().Contains("CONNECTION"))
-                            MessageHelper.ShowMessage(gcManager.Error.ToString().Contains("CONNECTION") ? "Connection Issues... Kindly re-try." : gcManager.Error.ToString());
+                            MessageHelper.Show(gcManager.Error.ToString().Contains("CONNECTION") ? "Connection Issues... Kindly re-try." : gcManager.Error.ToString());
                         else
                         {
                             // Error text that doesn't match the test above is cut to its first 100
                             // characters, so a 250-character fault shows as "Web Exception: " plus
                             // 100 characters.
                             string msg = (gcManager.Error.ToString().Length < 100) ? gcManager.Error.ToString() : gcManager.Error.ToString().Substring(0, 100);
-                            MessageHelper.ShowMessage("Web Exception: " + msg);
+                            MessageHelper.Show("Web Exception: " + msg);
                         }
                     }
                     _lstInfo = null;

@@ -286,22 +286,22 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                         MessageHelper.Show("Start or End or Market Date cannot be left empty");
                         return;
                     }
-                    DateTime dFromDate = DateTime.ParseExact(Helper.Helper.year4Dig(ddpFromDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                    DateTime dEndDate = DateTime.ParseExact(Helper.Helper.year4Dig(ddpEndDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    DateTime dFromDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(ddpFromDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    DateTime dEndDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(ddpEndDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                     if ((dEndDate - dFromDate).Days < 0)
                     {
                         MessageHelper.Show("From Date cannot be greater than To Date");
                         return;
                     }
 
-                    DateTime dMktDate = DateTime.ParseExact(Helper.Helper.year4Dig(ddpMkt.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    DateTime dMktDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(ddpMkt.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
 
 
-                    DateTime dStdt = DateTime.ParseExact(Helper.Helper.year4Dig(ddpFromDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                    DateTime dEnDt = DateTime.ParseExact(Helper.Helper.year4Dig(ddpEndDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    DateTime dStdt = DateTime.ParseExact(FenraTo.Helper.year4Dig(ddpFromDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    DateTime dEnDt = DateTime.ParseExact(FenraTo.Helper.year4Dig(ddpEndDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
 
 
-                    if(!Helper.Helper.DateCheck(ddpFromDate,ddpEndDate,CurrentCompany.Startdate,CurrentCompany.Enddate,null))
+                    if(!FenraTo.Helper.DateCheck(ddpFromDate,ddpEndDate,CurrentCompany.Startdate,CurrentCompany.Enddate,null))
                         return;
 
                     ControlDisable();

@@ -226,7 +226,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             mAddonProxy.GetRolesDetailsCompleted += new EventHandler<AddonProxy.GetRolesDetailsCompletedEventArgs>(mAddonProxy_GetRolesDetailsCompleted);
 
             // Each option maps to a fixed role key; an unknown option sends an empty key.
-            mAddonProxy.GetRolesDetailsAsync(lcOptionName == "brImpindfile2325" ? "IMPORTPOABENEFICIARYSTOCKS" : lcOptionName == "braddonpart21950" ? "PERSONALPOA" : lcOptionName == "brAddonUtili1400" ? "POASTOCK" : "");
+            mAddonProxy.GetRolesDetailsAsync(lcOptionName == "brImpindfile2325" ? "IMPORTPOABENEFICIARYSTOCKS" : lcOptionName == "braddonpart21950" ? "PERSONALPOA" : lcOptionName == "brAddonUtili1400" ? "POASTOCK" : "", "", "", null);
         }
 
         /// <summary>
