@@ -136,7 +136,7 @@ namespace FenraTo.Import
             // One-shot subscription, unhooked at once so a later call on the same client does not
             // run this handler twice.
             mClient.getImportExchangeTransdateCompleted -= new EventHandler<getImportExchangeTransdateCompletedEventArgs>(mClient_getImportExchangeTransdateCompleted);
-            if (DeCompressor.ErrorHandle(e.Error, "", "") && DeCompressor.Execute<List<ListContainer>>(e.Result, out lstClient))
+            if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<ListContainer>>(e.Result, out lstClient))
             {
                 // The sample files come back packed inside the first container of the result list.
                 loSampleFiles = DeCompressor.Execute<List<SampleFiles>>(lstClient[0].ListItem);

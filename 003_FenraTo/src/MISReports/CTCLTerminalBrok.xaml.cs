@@ -23,6 +23,13 @@ namespace FenraTo.MISReports
 {
     public partial class CTCLTerminalBrok : BaseControl, IBaseControl
     {
+        // Row of the firm list (STR1, STR2), as the sibling MIS screens declare it.
+        public class tblbrk
+        {
+            public String Str1 { get; set; }
+            public String Str2 { get; set; }
+        }
+
         private FenraTo.ServiceReference1.Service1Client loServProxy = null;
         private FenraTo.MISReportProxy.MISReportsServiceClient loMISProxy = null;
         private FenraTo.QueryDataProxy.QuanevoDataServiceClient objQuanevo = null;

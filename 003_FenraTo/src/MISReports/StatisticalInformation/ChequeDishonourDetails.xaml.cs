@@ -417,8 +417,8 @@ namespace FenraTo.MISReports.StatisticalInformation
             if (grdChequeDishonour.ItemsSource != null) grdChequeDishonour.ItemsSource = null;
             try
             {
-                ldStartdate = DateTime.ParseExact(dtFromdate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                ldEnddate = DateTime.ParseExact(dtTodate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                ldStartdate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtFromdate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                ldEnddate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtTodate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 lowebsrv = ServiceFactory.CreateMyReportsClient();
 
                 if (_OptionName == "brSEBIInspec2628" || _OptionName == "brSEBIInspec2777" || _OptionName == "brSEBIInspec2798") fillData();
@@ -808,8 +808,8 @@ namespace FenraTo.MISReports.StatisticalInformation
             if (UserState == "File" || UserState == "Print" || UserState == "Dos Preview")
             {
                 IsLoading = true;
-                ldStartdate = DateTime.ParseExact(dtFromdate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                ldEnddate = DateTime.ParseExact(dtTodate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                ldStartdate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtFromdate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                ldEnddate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtTodate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 lowebsrv.getChequeDishonourDosFileCompleted += new EventHandler<getChequeDishonourDosFileCompletedEventArgs>(lowebsrv_getChequeDishonourDosFileCompleted);
                 lowebsrv.getChequeDishonourDosFileAsync(ldStartdate, ldEnddate, RunDateTime, nosofCopies, CurrentCompany.Telnofen, tcOutputFileName, FileName, UserState, _OptionName);
             }
@@ -911,8 +911,8 @@ namespace FenraTo.MISReports.StatisticalInformation
 
         private void fillData()
         {
-            ldStartdate = DateTime.ParseExact(dtFromdate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
-            ldEnddate = DateTime.ParseExact(dtTodate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+            ldStartdate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtFromdate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+            ldEnddate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtTodate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
             int lnOtherShort = (chkOtherShort.IsChecked == true) ? 1 : 0;
             if (_OptionName == "brMISReports577")
             {
@@ -930,7 +930,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             }
             else if (_OptionName == "brSEBIInspec2628" || _OptionName == "brSEBIInspec2777")
             {
-                ldmarketdate = DateTime.ParseExact(dtMarketdate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                ldmarketdate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtMarketdate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 loutil = ServiceFactory.CreateUtilityServiceClient();
                 loutil.GetClientPldgeDetailsCompleted += new EventHandler<GetClientPldgeDetailsCompletedEventArgs>(loutil_GetClientPldgeDetailsCompleted);
                 if (_OptionName == "brSEBIInspec2628")
@@ -972,8 +972,8 @@ namespace FenraTo.MISReports.StatisticalInformation
 
         private void fillWindowPreview()
         {
-            ldStartdate = DateTime.ParseExact(dtFromdate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
-            ldEnddate = DateTime.ParseExact(dtTodate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+            ldStartdate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtFromdate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+            ldEnddate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtTodate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
 
             lowebsrv = ServiceFactory.CreateMyReportsClient();
 
@@ -1138,7 +1138,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                         if (mContainer[1].ListItem != null) Helper.SaveFileDialog(mContainer[1].ListItem, "JVFile_" + bllBase.getFileName());
                         List<ScJvImport> lstImpErrList = new List<ScJvImport>();
                         lstImpErrList = DeCompressor.Execute<List<ScJvImport>>(mContainer[0].ListItem);
-                        loJvobj = new PaymentImport(null, "ImportUtil742");
+                        loJvobj = new PaymentImport((byte[])null, "ImportUtil742");
                         AddTabItem(loJvobj, "Jv Import");
                         loJvobj.grdPaymentImport.ItemsSource = lstImpErrList;
                         lstImpErrList = null;
@@ -1504,9 +1504,9 @@ namespace FenraTo.MISReports.StatisticalInformation
         private void dtTodate_LostFocus(object sender, ValidationEventArgs e)
         {
             if (!(string.IsNullOrWhiteSpace(dtFromdate.DisplayText)))
-                ldStartdate = DateTime.ParseExact(dtFromdate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                ldStartdate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtFromdate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
             if (!(string.IsNullOrWhiteSpace(dtTodate.DisplayText)) && e.UpdateSource == UpdateEditorSource.ValueChanging)
-                ldEnddate = DateTime.ParseExact(dtTodate.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                ldEnddate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtTodate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
            
             if (e.UpdateSource == UpdateEditorSource.ValueChanging &&
                 DateTime.Compare(dtFromdate.DateTime, dtTodate.DateTime) > 0)

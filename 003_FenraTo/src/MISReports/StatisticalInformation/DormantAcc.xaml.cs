@@ -753,7 +753,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             // Execute writes lstDetails through an out argument before Count is checked. An empty
             // result therefore still replaces the list that the print path later binds in
             // objService_getDormantaccountdetailsCompleted.
-            if (DeCompressor.ErrorHandle(e.Error, "Error", deTranDate, "") && e.Result.Execute<List<LienFundSC>>(out lstDetails))
+            if (DeCompressor.ErrorHandle(e.Error, "Error", deTranDate, "") && DeCompressor.Execute<List<LienFundSC>>(e.Result, out lstDetails))
             {
                 // tcDormantAccfile is kept from the last successful fetch and is the only client
                 // reference Save_Click sends to UpdateDormantAcc. Saving before any refresh sends

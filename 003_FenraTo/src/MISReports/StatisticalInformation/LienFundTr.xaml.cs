@@ -341,7 +341,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 lcDataType = "C|C|C|C|C|C|C|C|N2|N2|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C";
                 lcVisible = "Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
                 lcColSumm = "N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
-                grColumnGen.Generate(lcFileHeader, lcFieldNames, lcVisible, lcWidth: lnWidth, lcDataType: lcDataType, lcColSumm: lcColSumm, grColGrid: grConLienFund);
+                grColumnGen.Generate(lcFileHeader, lcFieldNames, lcVisible, lnWidth, lcDataType, lcColSumm, grConLienFund);
 
             }
             else if (OptionName == "brclistats1333")
@@ -352,7 +352,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 lcDataType = "C|C|C|C|C|C|C|N2|C|C|C|N2|C|C|C|N2|C|N2|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C";
                 lcVisible = "Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
                 lcColSumm = "N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
-                grColumnGen.Generate(lcFileHeader, lcFieldNames, lcVisible, lcWidth: lnWidth, lcDataType: lcDataType, lcColSumm: lcColSumm, grColGrid: grConLienFund);
+                grColumnGen.Generate(lcFileHeader, lcFieldNames, lcVisible, lnWidth, lcDataType, lcColSumm, grConLienFund);
 
             }
             else if (OptionName == "brclistats1317")
@@ -363,7 +363,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 lcDataType = "C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C";
                 lcVisible = "Y|Y|Y|Y|N|N|N|N|N|N|N|N|N|N|N|N|Y|Y|Y|Y|Y|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
                 lcColSumm = "N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
-                grColumnGen.Generate(lcFileHeader, lcFieldNames, lcVisible, lcWidth: lnWidth, lcDataType: lcDataType, lcColSumm: lcColSumm, grColGrid: grConLienFund);
+                grColumnGen.Generate(lcFileHeader, lcFieldNames, lcVisible, lnWidth, lcDataType, lcColSumm, grConLienFund);
             }
             else if (OptionName == "brclistats1316")
             {
@@ -373,7 +373,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 lcDataType = "C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C";
                 lcVisible = "Y|Y|Y|Y|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
                 lcColSumm = "N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
-                grColumnGen.Generate(lcFileHeader, lcFieldNames, lcVisible, lcWidth: lnWidth, lcDataType: lcDataType, lcColSumm: lcColSumm, grColGrid: grConLienFund);
+                grColumnGen.Generate(lcFileHeader, lcFieldNames, lcVisible, lnWidth, lcDataType, lcColSumm, grConLienFund);
             }
             else if (OptionName == "brclistats1847")
             {
@@ -383,7 +383,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 lcDataType = "C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C";
                 lcVisible = "Y|Y|Y|Y|Y|Y|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
                 lcColSumm = "N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
-                grColumnGen.Generate(lcFileHeader, lcFieldNames, lcVisible, lcWidth: lnWidth, lcDataType: lcDataType, lcColSumm: lcColSumm, grColGrid: grConLienFund);
+                grColumnGen.Generate(lcFileHeader, lcFieldNames, lcVisible, lnWidth, lcDataType, lcColSumm, grConLienFund);
             }
         }
         #endregion
