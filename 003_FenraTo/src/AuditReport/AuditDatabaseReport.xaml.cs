@@ -312,18 +312,18 @@ namespace FenraTo.AuditReport
             {
                 if (e.p_Error.Substring(0, 2) == "99")
                 {
-                    if (((DBReturn)e.Result) != null)
+                    if (e.Result != null)
                     {
                         p_Error = e.p_Error;
-                        if (((DBReturn)e.Result).ZipName.Substring(0,3)== "01~")
+                        if (e.Result.ZipName.Substring(0,3)== "01~")
                         {
-                            MessageHelper.Show(((DBReturn)e.Result).ZipName);
+                            MessageHelper.Show(e.Result.ZipName);
                             return;
                         }
                         else
                         {
                             p_Error = e.p_Error;
-                            XElement lcXmlDoc = XDocument.Load(DeCompressor.getStreamResource(((DBReturn)e.Result).ZipStream, ((DBReturn)e.Result).ZipName)).Root;
+                            XElement lcXmlDoc = XDocument.Load(DeCompressor.getStreamResource(e.Result.ZipStream, e.Result.ZipName)).Root;
                             string count = "Ldtbl0".ToString();
                             List<clsTblgridclass> lcTblgridclasses = new List<clsTblgridclass>();
 
@@ -352,11 +352,11 @@ namespace FenraTo.AuditReport
             {
                 if (e.p_Error.Substring(0, 2) == "99")
                 {
-                    if (((DBReturn)e.Result) != null)
+                    if (e.Result != null)
                     {
                         if (e.p_Error != "99~0")
                         {
-                            List<Object> retList = AuditDatabaseDetails(((DBReturn)e.Result).ZipStream, ((DBReturn)e.Result).ZipName);
+                            List<Object> retList = AuditDatabaseDetails(e.Result.ZipStream, e.Result.ZipName);
                             if (e.UserState.ToString() == "FillData")
                             {
                                 grConAuditTrans.ItemsSource = (retList.ElementAt(0)) as List<clsTblgridclass>;
