@@ -1084,5 +1084,13 @@ namespace FenraTo
                 if (_rslt == AppControls.ErrorWindow.Result.No) { DeCompressor.UnZipFileOpen(dlg.FileName); }
             }
         }
+
+        public static class LogEntry
+        {
+            public static void Error(string operation, Exception ex)
+            {
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, operation);
+            }
+        }
     }
 }

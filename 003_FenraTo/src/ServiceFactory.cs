@@ -333,6 +333,11 @@ namespace FenraTo
             return service;
         }
 
+        public static void CloseMyReportsClient(MyServiceClient client)
+        {
+            client.Close();
+        }
+
         public static ImportServiceClient CreateImportClient()
         {
             var service = new ImportServiceClient(CreateBasicHttpBinding(), CreateEndpointAddress(ImportServiceLocation));

@@ -12,37 +12,37 @@ namespace FenraTo.MainReportProxy
     [GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class MainReportsServiceClient : System.ServiceModel.ClientBase<MainReportsService>, MainReportsService
     {
-        public event UpdateProcessCashbankLogCompletedEventHandler UpdateProcessCashbankLogCompleted;
+        public event System.EventHandler<UpdateProcessCashbankLogCompletedEventArgs> UpdateProcessCashbankLogCompleted;
 
-        public event getCashBankLOGReportCompletedEventHandler getCashBankLOGReportCompleted;
+        public event System.EventHandler<getCashBankLOGReportCompletedEventArgs> getCashBankLOGReportCompleted;
 
-        public event getJournalRegisterCompletedEventHandler getJournalRegisterCompleted;
+        public event System.EventHandler<getJournalRegisterCompletedEventArgs> getJournalRegisterCompleted;
 
-        public event getJVSeriesCompletedEventHandler getJVSeriesCompleted;
+        public event System.EventHandler<getJVSeriesCompletedEventArgs> getJVSeriesCompleted;
 
-        public event getJournalvoucherRefreshCompletedEventHandler getJournalvoucherRefreshCompleted;
+        public event System.EventHandler<getJournalvoucherRefreshCompletedEventArgs> getJournalvoucherRefreshCompleted;
 
-        public event getDosReportJournalvoucherCompletedEventHandler getDosReportJournalvoucherCompleted;
+        public event System.EventHandler<getDosReportJournalvoucherCompletedEventArgs> getDosReportJournalvoucherCompleted;
 
-        public event getCashBankChkrMakerDeatilsCompletedEventHandler getCashBankChkrMakerDeatilsCompleted;
+        public event System.EventHandler<getCashBankChkrMakerDeatilsCompletedEventArgs> getCashBankChkrMakerDeatilsCompleted;
 
-        public event getCashbankcheckermakerRefreshCompletedEventHandler getCashbankcheckermakerRefreshCompleted;
+        public event System.EventHandler<getCashbankcheckermakerRefreshCompletedEventArgs> getCashbankcheckermakerRefreshCompleted;
 
-        public event getDosCashbankcheckermakerCompletedEventHandler getDosCashbankcheckermakerCompleted;
+        public event System.EventHandler<getDosCashbankcheckermakerCompletedEventArgs> getDosCashbankcheckermakerCompleted;
 
-        public event ImportDPCDetailsCompletedEventHandler ImportDPCDetailsCompleted;
+        public event System.EventHandler<ImportDPCDetailsCompletedEventArgs> ImportDPCDetailsCompleted;
 
-        public event ClientWiseDPCDetailsCompletedEventHandler ClientWiseDPCDetailsCompleted;
+        public event System.EventHandler<ClientWiseDPCDetailsCompletedEventArgs> ClientWiseDPCDetailsCompleted;
 
-        public event getClientListCompletedEventHandler getClientListCompleted;
+        public event System.EventHandler<getClientListCompletedEventArgs> getClientListCompleted;
 
-        public event JvParamListCompletedEventHandler JvParamListCompleted;
+        public event System.EventHandler<JvParamListCompletedEventArgs> JvParamListCompleted;
 
-        public event getNCDClientBenCompletedEventHandler getNCDClientBenCompleted;
+        public event System.EventHandler<getNCDClientBenCompletedEventArgs> getNCDClientBenCompleted;
 
-        public event ImportMarginStatementCompletedEventHandler ImportMarginStatementCompleted;
+        public event System.EventHandler<ImportMarginStatementCompletedEventArgs> ImportMarginStatementCompleted;
 
-        public event getNotionalProfitLossSummaryCompletedEventHandler getNotionalProfitLossSummaryCompleted;
+        public event System.EventHandler<getNotionalProfitLossSummaryCompletedEventArgs> getNotionalProfitLossSummaryCompleted;
 
         public void UpdateProcessCashbankLogAsync(List<GetCashBankDetail> selectItem, int BancrecoYN, int nchkEntNarr, string loNarration1, string loNarration2, string loNarration3, string loNarration4, string NPRODUCTCODE, List<getSeriesmaster> PickupSearies, object userState = null)
         {
