@@ -4,13 +4,6 @@ namespace FenraTo.ReportDataProxy {
     
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
         
-        /// <summary>
-        /// Forwards straight to the channel's own async operation. Nothing is queued and no
-        /// completion event is raised here.
-        /// </summary>
-        public void getCollateralRegisterPrintAsync(Model.ModBreakupParamSC _Param) {
-            base.Channel.getCollateralRegisterPrint(_Param);
-        }
         
         /// <summary>
         /// Runs the report on a thread-pool thread and always raises
@@ -18,7 +11,7 @@ namespace FenraTo.ReportDataProxy {
         /// fails. userState is passed through untouched so the caller can match the event to its
         /// request.
         /// </summary>
-        public void getCollateralRegisterPrintAsyncOld(Model.ModBreakupParamSC _Param, object userState) {
+        public void getCollateralRegisterPrintAsync(Model.ModBreakupParamSC _Param, object userState = null) {
             // The captured locals belong to this one request, so concurrent calls never share
             // result or error state.
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
@@ -56,19 +49,13 @@ namespace FenraTo.ReportDataProxy {
 
 
 
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void GetDosOpbalMasterAsync(string ccboExch, string ccboBranch, string tcfilename, int tncopies, int tnFileType, int nchkentExch, int nchkentBranch, string tcFirmname) {
-            base.Channel.GetDosOpbalMaster(ccboExch, ccboBranch, tcfilename, tncopies, tnFileType, nchkentExch, nchkentBranch, tcFirmname);
-        }
 
 
         /// <summary>
         /// Background variant of GetDosOpbalMaster. It returns the zip result plus an output-type
         /// string, and raises GetDosOpbalMasterCompleted on the UI thread.
         /// </summary>
-        public void GetDosOpbalMasterAsyncOld(string ccboExch, string ccboBranch, string tcfilename, int tncopies, int tnFileType, int nchkentExch, int nchkentBranch, string tcFirmname, object userState) {
+        public void GetDosOpbalMasterAsync(string ccboExch, string ccboBranch, string tcfilename, int tncopies, int tnFileType, int nchkentExch, int nchkentBranch, string tcFirmname, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 Model.clsZipFile mResult = null;
                 // p_OutputType starts empty, so a failed call reports an empty output type rather
@@ -112,18 +99,12 @@ namespace FenraTo.ReportDataProxy {
 
 
 
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void getcashbankdetailsAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string p_XmlFileName, string lcDosFileName, int tnCopies, string ctxtFileName, int tncopgReportoutput, string tcPreFinYear) {
-            base.Channel.getcashbankdetails(tcCashbankcode, tdStartdate, tdEnddate, tnParticularexchange, tcExchangecode, tnEntirebranch, tcBranchcode, tnProductcode, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, p_XmlFileName, lcDosFileName, tnCopies, ctxtFileName, tncopgReportoutput, tcPreFinYear);
-        }
         
         /// <summary>
         /// Background variant of getcashbankdetails. It yields a zip result and an output type, and
         /// raises getcashbankdetailsCompleted on the UI thread.
         /// </summary>
-        public void getcashbankdetailsAsyncOld(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string p_XmlFileName, string lcDosFileName, int tnCopies, string ctxtFileName, int tncopgReportoutput, string tcPreFinYear, object userState) {
+        public void getcashbankdetailsAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnParticularexchange, string tcExchangecode, int tnEntirebranch, string tcBranchcode, int tnProductcode, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string p_XmlFileName, string lcDosFileName, int tnCopies, string ctxtFileName, int tncopgReportoutput, string tcPreFinYear, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 Model.clsZipFile mResult = null;
                 Exception _Exception = null; string p_OutputType = string.Empty; try
@@ -160,18 +141,12 @@ namespace FenraTo.ReportDataProxy {
         
         
         
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void getDosNarrMastAsync(string tcfilename, int tncopies, int tnFileType, string tcFirmname) {
-            base.Channel.getDosNarrMast(tcfilename, tncopies, tnFileType, tcFirmname);
-        }
         
         /// <summary>
         /// Background variant of getDosNarrMast. It returns a zip result and an output type, and
         /// raises getDosNarrMastCompleted on the UI thread.
         /// </summary>
-        public void getDosNarrMastAsyncOld(string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState) {
+        public void getDosNarrMastAsync(string tcfilename, int tncopies, int tnFileType, string tcFirmname, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                  Model.clsZipFile mResult = null; Exception _Exception = null;
                 string p_OutputType = string.Empty;
@@ -206,18 +181,12 @@ namespace FenraTo.ReportDataProxy {
         }
         
         
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void getBrokerageAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcTransactiontype, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string lcFirmFilter, int tnEntireproduct, string tcProductfilter, string lcReportOutput, string OptionType, string tcStartclientname, string tcEndclientname) {
-            base.Channel.getBrokerage(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcDbfalias, tcMainstring, tcSubstring, tcTransactiontype, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, lcFirmFilter, tnEntireproduct, tcProductfilter, lcReportOutput, OptionType, tcStartclientname, tcEndclientname);
-        }
         
         /// <summary>
         /// Background variant of getBrokerage. It returns only the zip result and raises
         /// getBrokerageCompleted on the UI thread.
         /// </summary>
-        public void getBrokerageAsyncOld(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcTransactiontype, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string lcFirmFilter, int tnEntireproduct, string tcProductfilter, string lcReportOutput, string OptionType, string tcStartclientname, string tcEndclientname, object userState) {
+        public void getBrokerageAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string tcTransactiontype, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string lcFirmFilter, int tnEntireproduct, string tcProductfilter, string lcReportOutput, string OptionType, string tcStartclientname, string tcEndclientname, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                  Model.clsZipFile mResult = null; Exception _Exception = null;
                 try
@@ -247,18 +216,12 @@ namespace FenraTo.ReportDataProxy {
             );
         }
         
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void getNbfcExpoAsync(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdMarketdate, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcMainstring, string tcSubstring) {
-            base.Channel.getNbfcExpo(tnDatasessionid, tdStartdate, tdEnddate, tdMarketdate, tnEntireZone, tcZonefilter, tnEntireregion, tcRegionfilter, tnEntirebranch, tcBranchfilter, tcMainstring, tcSubstring);
-        }
         
         /// <summary>
         /// Background variant of getNbfcExpo. It returns the zip result only and raises
         /// getNbfcExpoCompleted on the UI thread.
         /// </summary>
-        public void getNbfcExpoAsyncOld(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdMarketdate, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcMainstring, string tcSubstring, object userState) {
+        public void getNbfcExpoAsync(int tnDatasessionid, System.DateTime tdStartdate, System.DateTime tdEnddate, System.DateTime tdMarketdate, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, string tcMainstring, string tcSubstring, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate {
                 Model.clsZipFile mResult = null; Exception _Exception = null;
                  try
@@ -289,18 +252,12 @@ namespace FenraTo.ReportDataProxy {
             );
         }
 
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void GetCashSegmentReportAsync(Model.CashSegmentClientEntitySC objCashSegmentFilterCriteria, Model.CashSegListParam _listParam, string tnReportOutput) {
-            base.Channel.GetCashSegmentReport(objCashSegmentFilterCriteria, _listParam, tnReportOutput);
-        }
         
         /// <summary>
         /// Background variant of GetCashSegmentReport. Unlike the zip-based reports above, its
         /// result is a string.
         /// </summary>
-        public void GetCashSegmentReportAsyncOld(Model.CashSegmentClientEntitySC objCashSegmentFilterCriteria, Model.CashSegListParam _listParam, string tnReportOutput, object userState) {
+        public void GetCashSegmentReportAsync(Model.CashSegmentClientEntitySC objCashSegmentFilterCriteria, Model.CashSegListParam _listParam, string tnReportOutput, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate { 
                 string mResult = null; Exception _Exception = null; 
                 try
@@ -331,18 +288,12 @@ namespace FenraTo.ReportDataProxy {
             });
         }
         
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void getCashSegmentDetailsAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireClients, string tnReportOutput, bool IncludeCharges, int tnExcludeOptionsbf) {
-            base.Channel.getCashSegmentDetails(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, EntireClients, tnReportOutput, IncludeCharges, tnExcludeOptionsbf);
-        }
         
         /// <summary>
         /// Background variant of getCashSegmentDetails. It returns a string and raises
         /// getCashSegmentDetailsCompleted on the UI thread.
         /// </summary>
-        public void getCashSegmentDetailsAsyncOld(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireClients, string tnReportOutput, bool IncludeCharges, int tnExcludeOptionsbf, object userState) {
+        public void getCashSegmentDetailsAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireClients, string tnReportOutput, bool IncludeCharges, int tnExcludeOptionsbf, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate { 
                 string mResult = null; Exception _Exception = null;
                  try
@@ -372,18 +323,12 @@ namespace FenraTo.ReportDataProxy {
             } );
         }
 
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void ExportNetPositionRptAsync(Model.CashSegmentClientEntitySC objGlobalReport, Model.CashSegListParam _listParam, string tnReportOutput, bool IncludeCharges, int tnExcludeOptionsbf) {
-            base.Channel.ExportNetPositionRpt(objGlobalReport, _listParam, tnReportOutput, IncludeCharges, tnExcludeOptionsbf);
-        }
         
         /// <summary>
         /// Background variant of ExportNetPositionRpt. It returns a string and raises
         /// ExportNetPositionRptCompleted on the UI thread.
         /// </summary>
-        public void ExportNetPositionRptAsyncOld(Model.CashSegmentClientEntitySC objGlobalReport, Model.CashSegListParam _listParam, string tnReportOutput, bool IncludeCharges, int tnExcludeOptionsbf, object userState) {
+        public void ExportNetPositionRptAsync(Model.CashSegmentClientEntitySC objGlobalReport, Model.CashSegListParam _listParam, string tnReportOutput, bool IncludeCharges, int tnExcludeOptionsbf, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate { string mResult = null; Exception _Exception = null;
                  try
                 {
@@ -412,18 +357,12 @@ namespace FenraTo.ReportDataProxy {
             );
         }
         
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void CostBaseEtrPdfAsync(string pcTelnoFen, string lcFinancialYear, string CompanyAdd1, string CompanyAdd2, byte[] CustomeParameter, string tcFileName, string tcReportType, string tcExchange, string tcBookType, string tdFromdate, string tdTodate) {
-            base.Channel.CostBaseEtrPdf(pcTelnoFen, lcFinancialYear, CompanyAdd1, CompanyAdd2, CustomeParameter, tcFileName, tcReportType, tcExchange, tcBookType, tdFromdate, tdTodate);
-        }
         
         /// <summary>
         /// Background variant of CostBaseEtrPdf. The dates travel as strings and CustomeParameter
         /// as raw bytes. It returns a string and raises CostBaseEtrPdfCompleted on the UI thread.
         /// </summary>
-        public void CostBaseEtrPdfAsyncOld(string pcTelnoFen, string lcFinancialYear, string CompanyAdd1, string CompanyAdd2, byte[] CustomeParameter, string tcFileName, string tcReportType, string tcExchange, string tcBookType, string tdFromdate, string tdTodate, object userState) {
+        public void CostBaseEtrPdfAsync(string pcTelnoFen, string lcFinancialYear, string CompanyAdd1, string CompanyAdd2, byte[] CustomeParameter, string tcFileName, string tcReportType, string tcExchange, string tcBookType, string tdFromdate, string tdTodate, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate { string mResult = null; Exception _Exception = null;
                  try
                  {
@@ -452,18 +391,12 @@ namespace FenraTo.ReportDataProxy {
             );
         }
         
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void getCashSegmentCostBasisRptAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireClients, int tnShowPendingTrades) {
-            base.Channel.getCashSegmentCostBasisRpt(tnEntireExchange, tcEXchangeCode, tnEntirebooktype, tcBooktypeCode, tnStartsettlement, tnEndsettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcBackend, tcMainstring, tcSubstring, tnIgnoreexchange, tchavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcFirmFilter, tcProductfilter, tcScripFilter, OptType, EntireClients, tnShowPendingTrades);
-        }
         
         /// <summary>
         /// Background variant of getCashSegmentCostBasisRpt. It returns a string plus a file
         /// extension, and raises getCashSegmentCostBasisRptCompleted on the UI thread.
         /// </summary>
-        public void getCashSegmentCostBasisRptAsyncOld(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireClients, int tnShowPendingTrades, object userState) {
+        public void getCashSegmentCostBasisRptAsync(int tnEntireExchange, string tcEXchangeCode, int tnEntirebooktype, string tcBooktypeCode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, int tnIgnoreexchange, string tchavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmFilter, string tcProductfilter, string tcScripFilter, string OptType, int EntireClients, int tnShowPendingTrades, object userState = null) {
             // FileExt starts empty, so a failed call hands the handler an empty extension.
             System.Threading.ThreadPool.QueueUserWorkItem(delegate { string mResult = null; Exception _Exception = null; string FileExt = string.Empty;
                  try
@@ -497,19 +430,13 @@ namespace FenraTo.ReportDataProxy {
             );
         }
         
-        /// <summary>
-        /// Forwards to the channel's async operation with no queuing and no event.
-        /// </summary>
-        public void getClientBillRptAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcClientcode, string tcClientFilter, string tcStartclientname, string tcEndclientname, bool tlStockexchange, string tcDbillCashsettlementfilter, string tcDbillFosettlementfilter, string tcCbillCashsettlementfilter, string tcCbillFosettlementfilter, string BillFilterString, string SortingBy, int EntireClients, int tnEntireDates, System.DateTime tdStartDate, System.DateTime tdEndDate, int tnIgnoreConfirm, string OptionType, Model.NotionalPrfLossFilterCriteria objClientBillFilterCriteria, int tnClearbalance, int tnProductcode) {
-            base.Channel.getClientBillRpt(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tnIgnorefirmnumber, tnAngleselection, tnDatasessionid, tcClientcode, tcClientFilter, tcStartclientname, tcEndclientname, tlStockexchange, tcDbillCashsettlementfilter, tcDbillFosettlementfilter, tcCbillCashsettlementfilter, tcCbillFosettlementfilter, BillFilterString, SortingBy, EntireClients, tnEntireDates, tdStartDate, tdEndDate, tnIgnoreConfirm, OptionType, objClientBillFilterCriteria, tnClearbalance, tnProductcode);
-        }
         
         /// <summary>
         /// Background variant of getClientBillRpt. Besides the string result, it returns the
         /// jurisdiction list, the summary list, two bill-kind flags and a zip file, all delivered
         /// on the UI thread through getClientBillRptCompleted.
         /// </summary>
-        public void getClientBillRptAsyncOld(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcClientcode, string tcClientFilter, string tcStartclientname, string tcEndclientname, bool tlStockexchange, string tcDbillCashsettlementfilter, string tcDbillFosettlementfilter, string tcCbillCashsettlementfilter, string tcCbillFosettlementfilter, string BillFilterString, string SortingBy, int EntireClients, int tnEntireDates, System.DateTime tdStartDate, System.DateTime tdEndDate, int tnIgnoreConfirm, string OptionType, Model.NotionalPrfLossFilterCriteria objClientBillFilterCriteria, int tnClearbalance, int tnProductcode, object userState) {
+        public void getClientBillRptAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcClientcode, string tcClientFilter, string tcStartclientname, string tcEndclientname, bool tlStockexchange, string tcDbillCashsettlementfilter, string tcDbillFosettlementfilter, string tcCbillCashsettlementfilter, string tcCbillFosettlementfilter, string BillFilterString, string SortingBy, int EntireClients, int tnEntireDates, System.DateTime tdStartDate, System.DateTime tdEndDate, int tnIgnoreConfirm, string OptionType, Model.NotionalPrfLossFilterCriteria objClientBillFilterCriteria, int tnClearbalance, int tnProductcode, object userState = null) {
             // Every extra output starts as null or false, which is what the handler sees if the
             // call fails before setting it.
             System.Threading.ThreadPool.QueueUserWorkItem(delegate { string mResult = null; Exception _Exception = null;System.Collections.Generic.List<Model.GetSebiRegJurisdiction> lstSebiRegNo = null; System.Collections.Generic.List<Model.CashTransactionSegSC> listSummaryInfo = null; bool CashBill = false; bool DerivateBill = false; Model.clsZipFile loXMLFile = null;

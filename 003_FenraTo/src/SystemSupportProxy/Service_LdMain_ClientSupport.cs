@@ -458,10 +458,17 @@ public partial class getExchDetailsCompletedEventArgs : System.ComponentModel.As
         this.results = results;
     }
     
-    public Model.getExchDetails[] Result {
+    public Model.clsZipFile Result {
         get {
             this.RaiseExceptionIfNecessary();
-            return ((Model.getExchDetails[])(this.results[0]));
+            return ((Model.clsZipFile)(this.results[0]));
+        }
+    }
+    
+    public System.Collections.Generic.List<Model.SampleFiles> loSampleFile {
+        get {
+            this.RaiseExceptionIfNecessary();
+            return ((System.Collections.Generic.List<Model.SampleFiles>)(this.results[1]));
         }
     }
 }
@@ -836,9 +843,10 @@ public partial class SystemSupportServiceClient : System.ServiceModel.ClientBase
         System.Threading.Tasks.Task.Factory.StartNew(() => {
             getExchDetailsCompletedEventArgs args;
             try {
-                var result = this.getExchDetails(OptionCalled);
+                System.Collections.Generic.List<Model.SampleFiles> loSampleFile;
+                var result = this.getExchDetails(OptionCalled, out loSampleFile);
                 args = new getExchDetailsCompletedEventArgs(new object[] {
-                        result}, null, false, userState);
+                        result, loSampleFile}, null, false, userState);
             }
             catch (System.Exception ex) {
                 args = new getExchDetailsCompletedEventArgs(null, ex, false, userState);
