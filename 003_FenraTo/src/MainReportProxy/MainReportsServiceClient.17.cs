@@ -58,7 +58,7 @@ namespace FenraTo.MainReportProxy {
         
         public void getDosContractregisterAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, int OrderBy, object userState = null) {
             Task.Factory.StartNew(new Action(() =>
-              Channel.getDosContractregister(tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OrderBy)));
+              Channel.getDosContractregister(out string p_OutputType, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OrderBy)));
         }
         
         public void getCBCodeAsync(long tnBatchnumber, object userState = null) {
@@ -72,7 +72,7 @@ namespace FenraTo.MainReportProxy {
         /// </summary>
         public void ChequedetailsAsync(string tcStartchequeno, string tcEndchequeno, string tcExportcriteria, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnStartPhysicalno, string tcCashbankcode, string tcRtgsExportFormat, string tcAcceptedmode, Model.PaymentDetailsSC _PaymentDetailsSC, int tnchqprintforreversal, object userState = null) {
             Task.Factory.StartNew(new Action(() =>
-              Channel.Chequedetails(tcStartchequeno, tcEndchequeno, tcExportcriteria, tdStartdate, tdEnddate, tnStartPhysicalno, tcCashbankcode, tcRtgsExportFormat, tcAcceptedmode, _PaymentDetailsSC, tnchqprintforreversal)));
+              Channel.Chequedetails(out string p_OutputType, tcStartchequeno, tcEndchequeno, tcExportcriteria, tdStartdate, tdEnddate, tnStartPhysicalno, tcCashbankcode, tcRtgsExportFormat, tcAcceptedmode, _PaymentDetailsSC, tnchqprintforreversal)));
         }
         
         

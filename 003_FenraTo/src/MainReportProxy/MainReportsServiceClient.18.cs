@@ -711,6 +711,7 @@ namespace FenraTo.MainReportProxy
                 MainReportsServiceClient myclient;
                 Exception exception = null;
                 object mResult = null;
+                int LastChqNo = 0;
                 try
                 {
                     if (TwoTier)
@@ -721,7 +722,7 @@ namespace FenraTo.MainReportProxy
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
-                        mResult = myclient.getPrintingChargesMaster();
+                        mResult = myclient.getPrintingChargesMaster(out LastChqNo);
                     }
                 }
                 catch (Exception ex)
@@ -731,7 +732,7 @@ namespace FenraTo.MainReportProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() =>
                 {
                     if (getPrintingChargesMasterCompleted != null)
-                        getPrintingChargesMasterCompleted(this, new getPrintingChargesMasterCompletedEventArgs(new object[] { mResult }, exception, false, userState));
+                        getPrintingChargesMasterCompleted(this, new getPrintingChargesMasterCompletedEventArgs(new object[] { mResult, LastChqNo }, exception, false, userState));
                 }));
             });
         }
@@ -898,6 +899,7 @@ namespace FenraTo.MainReportProxy
                 MainReportsServiceClient myclient;
                 Exception exception = null;
                 object mResult = null;
+                string tcOutputfile = null;
                 try
                 {
                     if (TwoTier)
@@ -908,7 +910,7 @@ namespace FenraTo.MainReportProxy
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
-                        mResult = myclient.jvforReversalfin(tcXmlfile, tdTransactiondate, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcDebitac, tnSebimtfproduct);
+                        mResult = myclient.jvforReversalfin(out tcOutputfile, tcXmlfile, tdTransactiondate, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcDebitac, tnSebimtfproduct);
                     }
                 }
                 catch (Exception ex)
@@ -918,7 +920,7 @@ namespace FenraTo.MainReportProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() =>
                 {
                     if (jvforReversalfinCompleted != null)
-                        jvforReversalfinCompleted(this, new jvforReversalfinCompletedEventArgs(new object[] { mResult }, exception, false, userState));
+                        jvforReversalfinCompleted(this, new jvforReversalfinCompletedEventArgs(new object[] { mResult, tcOutputfile }, exception, false, userState));
                 }));
             });
         }
@@ -935,6 +937,8 @@ namespace FenraTo.MainReportProxy
                 MainReportsServiceClient myclient;
                 Exception exception = null;
                 object mResult = null;
+                string tcOutputfile = null;
+                Model.clsZipFile vDatFile = null;
                 try
                 {
                     if (TwoTier)
@@ -945,7 +949,7 @@ namespace FenraTo.MainReportProxy
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
-                        mResult = myclient.getPoaInstructions(tcXmlfile, tcFilepath, tdTransactiondate, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcDebitac);
+                        mResult = myclient.getPoaInstructions(tcXmlfile, tcFilepath, tdTransactiondate, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcDebitac, out tcOutputfile, out vDatFile);
                     }
                 }
                 catch (Exception ex)
@@ -955,7 +959,7 @@ namespace FenraTo.MainReportProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() =>
                 {
                     if (getPoaInstructionsCompleted != null)
-                        getPoaInstructionsCompleted(this, new getPoaInstructionsCompletedEventArgs(new object[] { mResult }, exception, false, userState));
+                        getPoaInstructionsCompleted(this, new getPoaInstructionsCompletedEventArgs(new object[] { mResult, tcOutputfile, vDatFile }, exception, false, userState));
                 }));
             });
         }
@@ -1079,6 +1083,8 @@ namespace FenraTo.MainReportProxy
                 MainReportsServiceClient myclient;
                 Exception exception = null;
                 object mResult = null;
+                string p_OutputType = null;
+                string p_SEBINo = null;
                 try
                 {
                     if (TwoTier)
@@ -1089,7 +1095,7 @@ namespace FenraTo.MainReportProxy
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
-                        mResult = myclient.getSubFinClientlisttable(tdStartDate, tdEndDate, tcClientCode, tcClientcodefilter, lstCliImp, PreFinancialYear, tcProductfilter, tnVirtualLedger, tnPrintonlybounced, tnPrintonlyFailures, tdTransactiondate, tnIgnoreeconfirm, lcDownloadDir);
+                        mResult = myclient.getSubFinClientlisttable(out p_OutputType, out p_SEBINo, tdStartDate, tdEndDate, tcClientCode, tcClientcodefilter, lstCliImp, PreFinancialYear, tcProductfilter, tnVirtualLedger, tnPrintonlybounced, tnPrintonlyFailures, tdTransactiondate, tnIgnoreeconfirm, lcDownloadDir);
                     }
                 }
                 catch (Exception ex)
@@ -1099,7 +1105,7 @@ namespace FenraTo.MainReportProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() =>
                 {
                     if (getSubFinClientlisttableCompleted != null)
-                        getSubFinClientlisttableCompleted(this, new getSubFinClientlisttableCompletedEventArgs(new object[] { mResult }, exception, false, userState));
+                        getSubFinClientlisttableCompleted(this, new getSubFinClientlisttableCompletedEventArgs(new object[] { mResult, p_OutputType, p_SEBINo }, exception, false, userState));
                 }));
             });
         }
@@ -1115,6 +1121,7 @@ namespace FenraTo.MainReportProxy
                 MainReportsServiceClient myclient;
                 Exception exception = null;
                 object mResult = null;
+                string XMLFileName = null;
                 try
                 {
                     if (TwoTier)
@@ -1125,7 +1132,7 @@ namespace FenraTo.MainReportProxy
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
-                        mResult = myclient.getSYDALIASuperSaver(tnSelection, tdStartdt, tdEnddt);
+                        mResult = myclient.getSYDALIASuperSaver(out XMLFileName, tnSelection, tdStartdt, tdEnddt);
                     }
                 }
                 catch (Exception ex)
@@ -1135,7 +1142,7 @@ namespace FenraTo.MainReportProxy
                 Application.Current.Dispatcher.BeginInvoke(new Action(() =>
                 {
                     if (getSYDALIASuperSaverCompleted != null)
-                        getSYDALIASuperSaverCompleted(this, new getSYDALIASuperSaverCompletedEventArgs(new object[] { mResult }, exception, false, userState));
+                        getSYDALIASuperSaverCompleted(this, new getSYDALIASuperSaverCompletedEventArgs(new object[] { mResult, XMLFileName }, exception, false, userState));
                 }));
             });
         }

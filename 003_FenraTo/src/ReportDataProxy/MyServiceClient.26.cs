@@ -16,7 +16,7 @@ namespace FenraTo.ReportDataProxy {
 
         public void getPortfolioDosFileAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleselection, string tcBackend, string tcMainstring, string tcSubstring, string tcClientfilter, int tnMarkethistory, System.DateTime tdMarketdate, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string tcOptionType, string tcCriteria, bool Pdf, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.getPortfolioDosFile(tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tcBackend, tcMainstring, tcSubstring, tcClientfilter, tnMarkethistory, tdMarketdate, tcFirmfilter, tnFileType, tncopies, tcfilename, tcOptionType, tcCriteria, Pdf);
+                base.Channel.getPortfolioDosFile(out string p_OutputType, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleselection, tcBackend, tcMainstring, tcSubstring, tcClientfilter, tnMarkethistory, tdMarketdate, tcFirmfilter, tnFileType, tncopies, tcfilename, tcOptionType, tcCriteria, Pdf);
             });
         }
 
@@ -40,13 +40,13 @@ namespace FenraTo.ReportDataProxy {
         /// </summary>
         public void getClientAGTSReportAsync(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, int tnAngleSelection, string tcMainString, string tcSubString, int tnIgnoreexchange, string tcHavingfilter, string tcTransactiontype, bool tlIgnorebroughtforward, string tcClientfilter, int tnIgnoreExtra, int tnMarkethistory, System.DateTime tdMarketdate, string tcProductfilter, string tcScripfilter, int tnNonemailclientonly, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.getClientAGTSReport(tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleSelection, tcMainString, tcSubString, tnIgnoreexchange, tcHavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcProductfilter, tcScripfilter, tnNonemailclientonly, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname);
+                base.Channel.getClientAGTSReport(out string p_OutputType, tnEntireexchange, tcExchangecode, tnEntirebooktype, tcBooktypecode, tnStartsettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tnAngleSelection, tcMainString, tcSubString, tnIgnoreexchange, tcHavingfilter, tcTransactiontype, tlIgnorebroughtforward, tcClientfilter, tnIgnoreExtra, tnMarkethistory, tdMarketdate, tcProductfilter, tcScripfilter, tnNonemailclientonly, tcStartclientcode, tcEndclientcode, tcStartclientname, tcEndclientname);
             });
         }
 
         public void getClientATGSEntirePDFAsync(string tcFileName, string ccboDrCrSelection, System.DateTime dtpFromDate, System.DateTime dtpToDate, string tcBasis, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.getClientATGSEntirePDF(tcFileName, ccboDrCrSelection, dtpFromDate, dtpToDate, tcBasis);
+                base.Channel.getClientATGSEntirePDF(out string p_OutputType, tcFileName, ccboDrCrSelection, dtpFromDate, dtpToDate, tcBasis);
             });
         }
 
@@ -78,13 +78,13 @@ namespace FenraTo.ReportDataProxy {
 
         public void getEmailReportAsync(Model.modSMSDetailReportparam vmodSMSDetailReportparam, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.getEmailReport(vmodSMSDetailReportparam);
+                base.Channel.getEmailReport(out string p_OutputType, vmodSMSDetailReportparam);
             });
         }
 
         public void getNBFCLedgerStockAsync(Model.ModBankSumParamSC _Param, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.getNBFCLedgerStock(_Param);
+                base.Channel.getNBFCLedgerStock(out string p_OutputType, _Param);
             });
         }
 
@@ -94,7 +94,7 @@ namespace FenraTo.ReportDataProxy {
         /// </summary>
         public void getCashDerFinPortRptAsync(Model.CashDerFinPortfolioSC _Param, Model.FinanceFilterCriteria objmod, Model.FinancialGridFilter objFilterOfGrid, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.getCashDerFinPortRpt(_Param, objmod, objFilterOfGrid);
+                base.Channel.getCashDerFinPortRpt(out string p_OutputType, _Param, objmod, objFilterOfGrid);
             });
         }
 
