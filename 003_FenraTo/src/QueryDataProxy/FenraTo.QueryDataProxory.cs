@@ -19,7 +19,7 @@ namespace FenraTo.QueryDataProxy {
                 try {
                     // This is a blocking call on the WCF channel. It holds a pool thread for the
                     // whole round trip, which is why it is kept off the caller's thread.
-                    this.Channel.getAutobooktypetransfer(tnAngleSelection, tcMainDematsettlementfilter, tcCashsettlementfilter, tcNodelsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcExCashSettlementfilter, tdTransactionDate);
+                    this.Channel.getAutobooktypetransfer(out string tcFileName1, out string tcFileName2, tnAngleSelection, tcMainDematsettlementfilter, tcCashsettlementfilter, tcNodelsettlementfilter, tcPhysicalsettlementfilter, tcDematsettlementfilter, tcExCashSettlementfilter, tdTransactionDate);
                     // Only one of the two event raises runs per call. On success, nothing reaches
                     // the caller when no handler is attached.
                     if ((this.getAutobooktypetransferCompleted != null)) {
@@ -113,7 +113,7 @@ namespace FenraTo.QueryDataProxy {
         public void getBranchDetailsAsync(int tnOptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 try {
-                    this.Channel.getBranchDetails(tnOptionType);
+                    this.Channel.getBranchDetails(tnOptionType, out RoleButton);
                     if ((this.getBranchDetailsCompleted != null)) {
                         this.getBranchDetailsCompleted(this, new getBranchDetailsCompletedEventArgs(null, null, false, userState));
                     }
@@ -374,7 +374,7 @@ namespace FenraTo.QueryDataProxy {
         public void getExchBookDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 try {
-                    this.Channel.getExchBookDetails(tdStartDate, tdEndDate);
+                    this.Channel.getExchBookDetails(out RoleButton, tdStartDate, tdEndDate);
                     if ((this.getExchBookDetailsCompleted != null)) {
                         this.getExchBookDetailsCompleted(this, new getExchBookDetailsCompletedEventArgs(null, null, false, userState));
                     }

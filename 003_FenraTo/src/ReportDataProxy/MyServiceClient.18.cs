@@ -40,8 +40,10 @@ namespace FenraTo.ReportDataProxy {
                 object[] results = null;
                 System.Exception error = null;
                 try {
-                    base.Channel.RefreshBenChgParam(vBenCharParam, cOptionName, LDDalvezoBranch);
-                    results = new object[0];
+                    string tcOutputfile, jvSaveFileMsg, dpSaveFileMsg, CsvFileName;
+                    Model.clsZipFile SaveFile;
+                    Model.clsZipFile result = base.Channel.RefreshBenChgParam(out tcOutputfile, out SaveFile, out jvSaveFileMsg, out dpSaveFileMsg, out CsvFileName, vBenCharParam, cOptionName, LDDalvezoBranch);
+                    results = new object[] { result, tcOutputfile, SaveFile, jvSaveFileMsg, dpSaveFileMsg, CsvFileName };
                 }
                 catch (System.Exception ex) {
                     error = ex;

@@ -29,17 +29,6 @@ namespace FenraTo.ServiceReference1 {
         public event System.EventHandler<GetDateCompletedEventArgs> GetDateCompleted;
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
-        public void getFirmRightsAsync(string p_Error, object userState = null) {
-            // The call runs on a thread-pool task that nobody awaits or observes, so a fault
-            // thrown by the channel is lost and the caller gets no signal on failure or
-            // completion. userState is accepted but never used, and none of the Completed events
-            // declared above is raised here.
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.getFirmRights(p_Error);
-            });
-        }
-        
-        [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void LD_KYCDatatableAsync(string p_SQL, string p_UserName, string p_Password, string p_Datastring, string tcFirmnumber, string tcFinancialyear, string p_Error, object userState = null) {
             // The call returns before the request is sent. Any work that needs the KYC result has
             // to wait for a completion signal, not for this method to return.
@@ -62,18 +51,13 @@ namespace FenraTo.ServiceReference1 {
             });
         }
         
-        /// <summary>
-        /// The wrapper is named OnlineOffline, but the contract operation it calls is
-        /// LD_Getbrokerage_OnlineOffline, with an underscore. A rename on either side must keep the
-        /// two in step.
-        /// </summary>
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public void LD_GetbrokerageOnlineOfflineAsync(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, string tcUserid, string tcUserpass, string lcDataString, string tcFirmnumber, string tcFinancialyear, string lcXmlFileName, string p_Error, string p_Date, object userState = null) {
             // The thirteen arguments are passed in declaration order. The contract binds them by
             // position, so reordering same-typed strings such as tcFirmnumber and tcFinancialyear
             // would not fail to compile; it would send the wrong values.
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.LD_Getbrokerage_OnlineOffline(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tcUserid, tcUserpass, lcDataString, tcFirmnumber, tcFinancialyear, lcXmlFileName, p_Error, p_Date);
+                base.Channel.LD_GetbrokerageOnlineOffline(tcFirmfilter, tdStartdate, tdEnddate, tcBranchFilter, tcProductFilter, tcUserid, tcUserpass, lcDataString, tcFirmnumber, tcFinancialyear, lcXmlFileName, ref p_Error, ref p_Date);
             });
         }
         
@@ -95,7 +79,7 @@ namespace FenraTo.ServiceReference1 {
             // family codes. Nothing on the client side checks that a start value is not after its
             // end value.
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.LD_GetNrifileExport(tdStartdate, tdEnddate, tcBankCode, tcStartClientCode, tcEndClientCode, tcFirmnumber, tcBankAccount, tcFileFormat, tcFinancialyear, tnUccClientCategory, tcUserid, tcUserpass, lcDataString, p_Error, p_Date, tnExportTerminalcode, tnConsolidate, tnClearing, tnClubpurchasesales, tcStartFamilyCode, tcEndFamilyCode, tcBranchCode);
+                base.Channel.LD_GetNrifileExport(out Model.clsZipFile loNriDetails, tdStartdate, tdEnddate, tcBankCode, tcStartClientCode, tcEndClientCode, tcFirmnumber, tcBankAccount, tcFileFormat, tcFinancialyear, tnUccClientCategory, tcUserid, tcUserpass, lcDataString, ref p_Error, ref p_Date, tnExportTerminalcode, tnConsolidate, tnClearing, tnClubpurchasesales, tcStartFamilyCode, tcEndFamilyCode, tcBranchCode);
             });
         }
         
