@@ -5,15 +5,11 @@ namespace FenraTo.QueryDataProxy {
     public partial class QuanevoDataServiceClient : System.ServiceModel.ClientBase<QuanevoDataService>, QuanevoDataService {
         
         public void getPledgeDetailsDosFileAsync(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, string tcFileName, int tnCopies, string p_OutputType, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                this.Channel.getPledgeDetailsDosFileAsync(tdHoldingupto, tdMarketdate, tcPledgefilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tcFileName, tnCopies, p_OutputType, userState);
-            });
+            GetPledgeDetailsDosFileAsync(tdHoldingupto, tdMarketdate, tcPledgefilter, tnEntirebranch, tcBranchfilter, tnEntireregion, tcRegionfilter, tnEntirezone, tcZonefilter, tcFileName, tnCopies, p_OutputType, userState);
         }
         
         public void DOSPoolDetailsAsync(PoolDetailsparam param, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                this.Channel.DOSPoolDetailsAsync(param, userState);
-            });
+            getPoolDetailsDosfileAsync(param, userState);
         }
     }
 }

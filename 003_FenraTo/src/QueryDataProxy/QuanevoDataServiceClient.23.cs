@@ -655,40 +655,5 @@ namespace FenraTo.QueryDataProxy
         }
         #endregion
 
-        #region GetMarginMonitorDates - Srno 9011
-        /// <summary>
-        /// To Get StartDate, EndDate, CurrentDate from bll based on date 
-        /// </summary>
-        public void GetMarginMonitorDates(DateTime tdStartDate, DateTime tdEndDate, object userState)
-        {
-            ThreadPool.QueueUserWorkItem(
-            state =>
-             {
-                 Exception _Exception = null;
-                 DataSet mResult = null;
-                 try
-                 {
-                     if (TwoTier)
-                     {
-                         mResult = new BLL.bllMarRiskMonitor(CurrentUserObj).GetMarginMonitorDates(tdStartDate, tdEndDate);
-                     }
-                     else
-                     {
-                         var client = ServiceFactory.CreateQuanevoDataClient();
-                         mResult = client.GetMarginMonitorDates(tdStartDate, tdEndDate);
-                     }
-                 }
-                 catch (Exception ex)
-                 {
-                     _Exception = ex;
-                 }
-                 Application.Current.Dispatcher.BeginInvoke(new Action(() =>
-                 {
-                     if (this.GetMarginMonitorDatesCompleted != null)
-                         this.GetMarginMonitorDatesCompleted(this, new QueryDataProxy.GetMarginMonitorDatesCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
-                 }));
-             });               
-        }
-        #endregion
     }
 }

@@ -225,7 +225,7 @@ namespace FenraTo.ReportDataProxy
     	    {
     	        // The pool thread waits on the service for the whole job.
     	        try {
-    	            ((FenraTo.ReportDataProxy.MyService)(this)).derpossummary(tnDatasessionid, tcExchangecode, tcBooktypecode, tnVallan, tdTransactiondate, tcDbfalias, tnAngleselection, tcBackend, tnOnlyfofa, tdFinancedate, tnExcludebillspan, tlFamily, tnOnlyviolation, tnViolationamount, tcOrderdataby, tnIgnoresubbroker, tnClienttrades, tnFoStocks, tnMarginstock, tcSettlementfilter, tnIlliquidpickup, tdIlliquiddate, tnCorporateCollateralfactor, tnPickupltp, tdMarketdate);
+    	            ((FenraTo.ReportDataProxy.MyService)(this)).derpossummary(out string vXmlFileName, tnDatasessionid, tcExchangecode, tcBooktypecode, tnVallan, tdTransactiondate, tcDbfalias, tnAngleselection, tcBackend, tnOnlyfofa, tdFinancedate, tnExcludebillspan, tlFamily, tnOnlyviolation, tnViolationamount, tcOrderdataby, tnIgnoresubbroker, tnClienttrades, tnFoStocks, tnMarginstock, tcSettlementfilter, tnIlliquidpickup, tdIlliquiddate, tnCorporateCollateralfactor, tnPickupltp, tdMarketdate);
     	        }
     	        catch (System.Exception ex) {
     	            // Other exception types end here without inspection.
@@ -308,7 +308,7 @@ namespace FenraTo.ReportDataProxy
     	    {
     	        // Blocking call that runs after this method has returned.
     	        try {
-    	            ((FenraTo.ReportDataProxy.MyService)(this)).Spaninterestcalculation(tcfirmnumber, tdStartdate, tdEnddate, tnCreditInterest, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tnChargeabove, tnAngleSelection, Options, tcClientCode, tcCgstoffsetaccount, tcSgstoffsetaccount, tcIgstoffsetaccount, tcUgstoffsetaccount, tnApplygst, tcServicestate);
+    	            ((FenraTo.ReportDataProxy.MyService)(this)).Spaninterestcalculation(out string CsvFileName, tcfirmnumber, tdStartdate, tdEnddate, tnCreditInterest, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tnChargeabove, tnAngleSelection, Options, tcClientCode, tcCgstoffsetaccount, tcSgstoffsetaccount, tcIgstoffsetaccount, tcUgstoffsetaccount, tnApplygst, tcServicestate);
     	        }
     	        catch (System.Exception ex) {
     	            // Exact-type match only.

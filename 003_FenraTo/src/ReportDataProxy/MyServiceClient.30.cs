@@ -427,13 +427,6 @@ namespace FenraTo.ReportDataProxy {
             }));
         }
         
-        public void getIndividualDpRptAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object userState) {
-            System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.OngetIndividualDpRptheaders),
-                    new GetIndividualDpRptState() {
-                        MyServiceClient = this,
-                        tcMainstring = tcMainstring, tcfilename = tcfilename, tncopies = tncopies, tnFileType = tnFileType, tcStartCode = tcStartCode, tcEndCode = tcEndCode, userState = userState
-                    });
-        }
 
         private void OngetIndividualDpRptheaders(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((GetIndividualDpRptState) (CsvEnc)).MyServiceClient);
