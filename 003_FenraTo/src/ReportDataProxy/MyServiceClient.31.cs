@@ -13,7 +13,7 @@ namespace FenraTo.ReportDataProxy
         /// the WPF dispatcher thread. The same shape repeats in every method of this class, so a
         /// change to one usually belongs in all of them.
         /// </summary>
-        public void GetDosCommodityTurnOverAsync(object state, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode)
+        public void GetDosCommodityTurnOverAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object state = null)
         {
             // Everything inside this lambda runs off the UI thread. It must not touch WPF controls
             // directly; only the dispatcher callback below may do that.
@@ -76,7 +76,7 @@ namespace FenraTo.ReportDataProxy
         /// Same pattern as the commodity turnover method, for the commodity-specific report. It
         /// takes the same parameter set and returns a zip result plus an output type.
         /// </summary>
-        public void GetDosCommoditySpecificAsync(object state, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode)
+        public void GetDosCommoditySpecificAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -118,7 +118,7 @@ namespace FenraTo.ReportDataProxy
         /// Requests the schedule report in the background. Unlike the text-style report methods,
         /// the second value returned is an XML file name rather than an output type.
         /// </summary>
-        public void getScheduleAsync(object state, int tnAngleselection, int tnDatasessionid, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision)
+        public void getScheduleAsync(int tnAngleselection, int tnDatasessionid, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -161,7 +161,7 @@ namespace FenraTo.ReportDataProxy
         /// PreFinancialYear, which is passed just before the file-name output in the in-process
         /// call.
         /// </summary>
-        public void getBalanceSheetAsync(object state, int tnAngleselection, int tnDatasessionid, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, string PreFinancialYear)
+        public void getBalanceSheetAsync(int tnAngleselection, int tnDatasessionid, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, string PreFinancialYear, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -197,7 +197,7 @@ namespace FenraTo.ReportDataProxy
         /// Profit and loss request. Its parameters mirror getBalanceSheetAsync exactly, including
         /// PreFinancialYear.
         /// </summary>
-        public void getProfitlossAsync(object state, int tnAngleselection, int tnDatasessionid, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, string PreFinancialYear)
+        public void getProfitlossAsync(int tnAngleselection, int tnDatasessionid, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, string PreFinancialYear, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -234,7 +234,7 @@ namespace FenraTo.ReportDataProxy
         /// copies and file type come before PreFinancialYear. The second result is an output type,
         /// not an XML file name.
         /// </summary>
-        public void getDosProfitlossAsync(object state, int tnAngleselection, int tnDatasessionid, string tcOptionType, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, string tcfilename, int tncopies, int tnFileType, string PreFinancialYear)
+        public void getDosProfitlossAsync(int tnAngleselection, int tnDatasessionid, string tcOptionType, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFirmFilter, string tcProductFilter, int tnEntireBranch, string tcBranchfilter, int tnEntireZone, string tcZoneFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireExchange, string tcExchangeCode, int tnPreviousyearComparision, string tcfilename, int tncopies, int tnFileType, string PreFinancialYear, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -274,7 +274,7 @@ namespace FenraTo.ReportDataProxy
         /// Up-front margin report. This is the only method here with two outputs: an XML file name
         /// and a second zip file. The event carries all three values.
         /// </summary>
-        public void getUpFrontMarginAsync(object state, int tnAngleSelection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnStockTimes, string tcExchangeFilter, string tcClientFilter, string tcStartClientCode, string tcEndClientCode, string tcStartClientName, string tcEndClientName)
+        public void getUpFrontMarginAsync(int tnAngleSelection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnStockTimes, string tcExchangeFilter, string tcClientFilter, string tcStartClientCode, string tcEndClientCode, string tcStartClientName, string tcEndClientName, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -318,7 +318,7 @@ namespace FenraTo.ReportDataProxy
         /// Courier register request. Each filter is given as an "entire" flag followed by its
         /// filter string, for client, branch, region and zone, in that order.
         /// </summary>
-        public void getCourierRegisterAsync(object state, int tnAngleSelection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntireClient, string tcClientFilter, int tnEntireBranch, string tcBranchFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireZone, string tcZoneFilter)
+        public void getCourierRegisterAsync(int tnAngleSelection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntireClient, string tcClientFilter, int tnEntireBranch, string tcBranchFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireZone, string tcZoneFilter, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -354,7 +354,7 @@ namespace FenraTo.ReportDataProxy
         /// Text-output courier register. It takes the same filters as getCourierRegisterAsync,
         /// followed by file name, copies, file type and option type. It returns an output type.
         /// </summary>
-        public void getDosCourierRegisterAsync(object state, int tnAngleSelection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntireClient, string tcClientFilter, int tnEntireBranch, string tcBranchFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireZone, string tcZoneFilter, string tcfilename, int tncopies, int tnFileType, string tcOptionType)
+        public void getDosCourierRegisterAsync(int tnAngleSelection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntireClient, string tcClientFilter, int tnEntireBranch, string tcBranchFilter, int tnEntireRegion, string tcRegionFilter, int tnEntireZone, string tcZoneFilter, string tcfilename, int tncopies, int tnFileType, string tcOptionType, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -391,7 +391,7 @@ namespace FenraTo.ReportDataProxy
         /// Text-output up-front margin. Unlike getUpFrontMarginAsync, it returns only one zip plus
         /// an output type, so its event array has two entries.
         /// </summary>
-        public void getDosUpFrontMarginAsync(object state, int tnAngleSelection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnStockTimes, string tcExchangeFilter, string tcClientFilter, string tcStartClientCode, string tcEndClientCode, string tcStartClientName, string tcEndClientName, string tcfilename, int tncopies, int tnFileType, string tcOptionType)
+        public void getDosUpFrontMarginAsync(int tnAngleSelection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnStockTimes, string tcExchangeFilter, string tcClientFilter, string tcStartClientCode, string tcEndClientCode, string tcStartClientName, string tcEndClientName, string tcfilename, int tncopies, int tnFileType, string tcOptionType, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -428,7 +428,7 @@ namespace FenraTo.ReportDataProxy
         /// Voucher details request. It filters by date range, voucher number range and client code
         /// or name range, with PreFinancialYear last before the output.
         /// </summary>
-        public void getVoucherdetailsAsync(object state, int tnAngleselection, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntirevoucher, string tcStartvoucherno, string tcEndvoucherno, string tcClientfilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndClientName, string PreFinancialYear)
+        public void getVoucherdetailsAsync(int tnAngleselection, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntirevoucher, string tcStartvoucherno, string tcEndvoucherno, string tcClientfilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndClientName, string PreFinancialYear, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -464,7 +464,7 @@ namespace FenraTo.ReportDataProxy
         /// High/low cheque details. The cash or bank code comes first, ahead of the dates, which
         /// differs from the other methods' leading angle selection.
         /// </summary>
-        public void getHighLowChequeDtlsAsync(object state, string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, string tcMainString, string tcSubString, int tnEntireVouchernos, string tcStartVouchernumber, string tcEndvouchernumber)
+        public void getHighLowChequeDtlsAsync(string tcCashbankcode, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, string tcMainString, string tcSubString, int tnEntireVouchernos, string tcStartVouchernumber, string tcEndvouchernumber, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
@@ -501,7 +501,7 @@ namespace FenraTo.ReportDataProxy
         /// copies, file type, page-skip flag and page length, then PreFinancialYear, and it returns
         /// an output type.
         /// </summary>
-        public void getDosJournalVoucherDetailsAsync(object state, int tnAngleselection, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntirevoucher, string tcStartvoucherno, string tcEndvoucherno, string tcClientfilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndClientName, string tcfilename, int tncopies, int tnFileType, bool tlPageSkip, int tnPageLenth, string PreFinancialYear)
+        public void getDosJournalVoucherDetailsAsync(int tnAngleselection, string tcMainstring, string tcSubstring, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnEntirevoucher, string tcStartvoucherno, string tcEndvoucherno, string tcClientfilter, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndClientName, string tcfilename, int tncopies, int tnFileType, bool tlPageSkip, int tnPageLenth, string PreFinancialYear, object state = null)
         {
             Task.Factory.StartNew(() =>
             {
