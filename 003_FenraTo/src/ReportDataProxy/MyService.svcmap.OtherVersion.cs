@@ -2,8 +2,6 @@ using System;
 
 namespace FenraTo.ReportDataProxy {
 
-    [System.CodeDom.Compiler.GeneratedCode("System.ServiceModel", "4.0.0.0")]
-    [System.Diagnostics.DebuggerStepThrough()]
     public partial class MyServiceClient : System.ServiceModel.ClientBase<MyService>, MyService {
         public void getDosBulkDealsReportAsync(string FileName, System.DateTime TransactionDate, string cOutputFileName, int tnNoOfCopies, string Settlement, string tcAction, string BulkTrades, bool RunDate, bool RunTime, object userState) {
             void getDosBulkDealsReportAsync1() {
