@@ -11,7 +11,7 @@ namespace FenraTo.ReportDataProxy {
                         tcMainstring = tcMainstring, tcfilename = tcfilename, tncopies = tncopies, tnFileType = tnFileType, tcStartCode = tcStartCode, tcEndCode = tcEndCode, userState = userState
                     });
         }
-            private void OngetIndividualDpRptheaders(object CsvEnc) {
+        private void OngetIndividualDpRptheaders(object CsvEnc) {
             MyServiceClient client = (MyServiceClient)(((GetIndividualDpRptState) (CsvEnc)).MyServiceClient);
             GetIndividualDpRptState state = (GetIndividualDpRptState) (CsvEnc);
             System.Exception exception = null;
