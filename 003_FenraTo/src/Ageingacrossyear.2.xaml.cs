@@ -28,7 +28,7 @@ using DevExpress.Xpf.NavBar;
 
 namespace FenraTo
 {
-    public partial class Ageingacrossyear : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+    public partial class Ageingacrossyear : BaseControl, IBaseControl
     {
         #region METHODS
 

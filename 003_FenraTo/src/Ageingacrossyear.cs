@@ -19,7 +19,7 @@ namespace FenraTo
     /// <summary>
     /// Interaction logic for Ageingacrossyear.xaml
     /// </summary>
-    public partial class Ageingacrossyear : BaseControl, AppControls.IBaseControl, System.Windows.Markup.IComponentConnector, System.Windows.Markup.IStyleConnector
+    public partial class Ageingacrossyear : BaseControl, AppControls.IBaseControl
     {
         #region Declaration
 
@@ -97,7 +97,7 @@ namespace FenraTo
 
         List<AgeingAcrossYearSC> _lstDebtCredtAgeing = null;
         List<AgeingAcrossYearSC> _lstSEBItAgeing = null;
-        List<tblld> _tblld = new List<tblld>();
+        List<Model.tblld> _tblld = new List<Model.tblld>();
         List<GetBranchMaster> _listBranch = null;
         List<AppControls.tbllds> lstShortcutInfo = null;
         List<GetBranchMaster> _BranchCode = null;

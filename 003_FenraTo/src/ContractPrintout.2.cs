@@ -22,7 +22,7 @@ using FenraTo.MainReportProxy;
 
 namespace FenraTo
 {
-    public partial class ContractPrintout : AppControls.BaseControl, System.Windows.Markup.IComponentConnector, System.Windows.Markup.IStyleConnector
+    public partial class ContractPrintout : AppControls.BaseControl
     {
         public void GetClientData(string cGoFor = "Report")
         {

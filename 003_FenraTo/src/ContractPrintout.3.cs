@@ -33,7 +33,7 @@ using System.Windows.Threading;
     using DevExpress.XtraReports.UI;
 	using Model;
 	
-	public partial class ContractPrintout : BaseControl, IBaseControl, IComponentConnector, IStyleConnector
+	public partial class ContractPrintout : BaseControl, IBaseControl
 	{
 		 private bool ContractNoFilter(int lnExchangSelected)
         {

@@ -17,7 +17,7 @@ using System.Xml.Linq;
 
 namespace FenraTo
 {
-    public partial class MarRiskMonitor : AppControls.BaseControl, AppControls.IBaseControl, System.Windows.Markup.IComponentConnector, System.Windows.Markup.IStyleConnector
+    public partial class MarRiskMonitor : AppControls.BaseControl, AppControls.IBaseControl
     {
         public List<object> NetStock(clsZipFile _result)
         {

@@ -1,6 +1,0 @@
-namespace FenraTo
-{
-    public partial class ContractPrintout
-    {
-    }
-}
