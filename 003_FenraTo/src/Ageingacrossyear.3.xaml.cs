@@ -300,12 +300,12 @@ namespace FenraTo
         /// </summary>
         private void BtnEnableDissable(bool Refresh, bool Excel, bool Save, bool Sms)
         {
-            navCrud.EnableButton(ButtonType.Refresh, Refresh);
-            navCrud.EnableButton(ButtonType.Excel, Excel);
-            navCrud.EnableButton(ButtonType.Save, Save);
+            navCrud.EnableButton(AppControls.ButtonType.Refresh, Refresh);
+            navCrud.EnableButton(AppControls.ButtonType.Excel, Excel);
+            navCrud.EnableButton(AppControls.ButtonType.Save, Save);
             if (tcOption == "brDebtorsCre1834")
             {
-                navCrud.EnableButton(ButtonType.SMS, Sms);
+                navCrud.EnableButton(AppControls.ButtonType.SMS, Sms);
             }
         }
 
@@ -370,7 +370,7 @@ namespace FenraTo
         {
             // The Split (export download) button stays enabled only for brNOWFrontEn2573.
             if (tcOption != "brNOWFrontEn2573")
-            navCrud.EnableButton(ButtonType.Split, false);
+            navCrud.EnableButton(AppControls.ButtonType.Split, false);
             navCrud.SplitFunc = new Func<bool>(CommandSplit);
             // Refresh, Excel and Save do nothing while lRefreshedClicked is set. Excel and Save
             // also need at least one visible grid row, and they still return true so the

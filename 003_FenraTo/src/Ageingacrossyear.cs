@@ -278,7 +278,7 @@ namespace FenraTo
                     navCrud.ShowSettings = true;
                     navCrud.ShowSplit = navCrud.ShowSendMail = true;
                     // Design stays disabled for this option even though Settings is shown.
-                    navCrud.EnableButton(ButtonType.Design, false);
+                    navCrud.EnableButton(AppControls.ButtonType.Design, false);
                 }
 
                 if(tcOption == "brDebtorsCre1834")

@@ -46,14 +46,14 @@ namespace FenraTo
                 IsLoading = true;
                 // A target path is sent only for PDF and Digital File output; every other output,
                 // including Preview, gets an empty path.
-                String path = ((ccboSendOutput.SelectedItem as tblld).Str1 == "PDF" || (ccboSendOutput.SelectedItem as tblld).Str1 == "Digital File") ? ctxtFileName.Text : string.Empty;
-                String sType = (ccboContractNaming.SelectedItem as tblld).Str1;
+                String path = ((ccboSendOutput.SelectedItem as Model.tblld).Str1 == "PDF" || (ccboSendOutput.SelectedItem as Model.tblld).Str1 == "Digital File") ? ctxtFileName.Text : string.Empty;
+                String sType = (ccboContractNaming.SelectedItem as Model.tblld).Str1;
                 String txtFrom = this.txtFrom.Text;
                 String txtTo = this.txtTo.Text;
                 Int32 Bomexchangewise = cboSelectionCriteria.Text.Contains("Exchange wise Contract") ? 1 : 0;
                 Int32 gstContract = cboSelectionCriteria.Text.Contains("GST Implementation") ? 1 : 0;
                 // The progress timer is started for every output except Preview.
-                if ((ccboSendOutput.SelectedItem as tblld).Str1 != "Preview") DuplexExpStatus.myFlipper.StartTimer();
+                if ((ccboSendOutput.SelectedItem as Model.tblld).Str1 != "Preview") DuplexExpStatus.myFlipper.StartTimer();
                 // The format checks below run in order and each overwrites tnAnglselection, so
                 // when several selection texts match, the last matching check decides the value
                 // sent; "Contract Bill Format" comes last and also replaces the option type.
@@ -69,7 +69,7 @@ namespace FenraTo
                 // Int16 range, which ends up in the catch.
                 int ccopies = Convert.ToInt16(nspnTotcopies.Text);
                 bool lastTradedDate = cboSelectionCriteria.Text.Contains("Last Traded Date");
-                String deliveryContract = (ccboDelStatus.SelectedItem as tblld).Str1;
+                String deliveryContract = (ccboDelStatus.SelectedItem as Model.tblld).Str1;
                 Int32 printHead = cboSelectionCriteria.Text.Contains("Print At H.O.") ? 1 : 0;
                 Int32 nSegFlag = ccboSegment.SelectedIndex;
                 int clearcorp = chkEnableclearcorp.IsChecked.GetValueOrDefault() == true ? 1 : 0;
@@ -81,7 +81,7 @@ namespace FenraTo
                 _ReportData.MergedContractCompleted += new EventHandler<MergedContractCompletedEventArgs>(mClient_MergedContractCompleted);
                 _ReportData.MergedContractAsync(tcCashsettlementfilter, tcFosettlementfilter, tcSettlementfilter, tcLedgerfilter, tcDigitalfilter, tcContractFilter, tcBillChargesFilter, tcClientfilter,
                     tcExchangefilter, tdTransactiondate, tnPrintbouncedcontract, tnOnlyfailures, tnAnglselection, tlContbillcombine, tcExchangeOperation, tcScripfilter, tnSortorder, tnEntirecontract, tnStartcontractno, tnEndcontractno, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, "",
-            tnIgnoreinstitution, txtFrom, txtTo, Bomexchangewise, deliveryContract, printHead, lastTradedDate, "", "", "", "", "", (ccboSendOutput.SelectedItem as tblld).Str1, path, sType, optionType, ccopies, gstContract, nSegFlag, clearcorp, cboSelectionCriteria.Text.Contains("Exclude GST Clients") ? 1 : 0, cboSelectionCriteria.Text.Contains("Only QR Code Clients") ? 1 : 0, vUserState);
+            tnIgnoreinstitution, txtFrom, txtTo, Bomexchangewise, deliveryContract, printHead, lastTradedDate, "", "", "", "", "", (ccboSendOutput.SelectedItem as Model.tblld).Str1, path, sType, optionType, ccopies, gstContract, nSegFlag, clearcorp, cboSelectionCriteria.Text.Contains("Exclude GST Clients") ? 1 : 0, cboSelectionCriteria.Text.Contains("Only QR Code Clients") ? 1 : 0, vUserState);
             }
 
             catch (Exception ex)
