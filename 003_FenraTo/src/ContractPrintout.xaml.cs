@@ -74,6 +74,7 @@ namespace FenraTo
         private MISReportProxy.MISReportsServiceClient _MISReportProxy = null;
 
         private App app = (App)System.Windows.Application.Current;
+        public CustomControl.DuplexExportStatus DuplexExpStatus = new CustomControl.DuplexExportStatus();
 
         private List<tblld> lstSlctOutput = new List<tblld>();
         private List<tblld> lstCntrctNmg = new List<tblld>();
