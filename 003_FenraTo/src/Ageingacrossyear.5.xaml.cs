@@ -19,6 +19,10 @@ namespace FenraTo
     /// </summary>
     public partial class Ageingacrossyear : AppControls.BaseControl
     {
+        // The menu options this screen opens under and the keys its default settings are saved under;
+        // only their names are used (ToString).
+        private enum EnumKeyForSetDefaultSetting { brDebtorsCre1834, brDebtorsCre1837, brNOWFrontEn2573, brclistats2968, DebtorsCre1834, DebtorsCre1837 }
+
         #region SMSClick
 
         private void fnSmsClick()
