@@ -84,17 +84,6 @@ namespace BLL
         public string SaveCTCLIPMast(string tcOptionName, string tcAction, string tcIpAddr, string tcBranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class BLLCTCLTerminalBrok
-    {
-        public BLLCTCLTerminalBrok(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile DosITTurnover(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tnCopies, string tcFilename, string tcOptionType, string tcReportOutput, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getChangePymtReqStatus(System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getCtclMaster(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getITTurnoverReport(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getMasterDetails(string lcProductFirmFilter, string lcBranchFirmFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveChangePymtReqStatus(string p_Str, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class BLLCliNonUsingSw
     {
         public BLLCliNonUsingSw(Model.modUser CurrentUserObj) { }
@@ -135,9 +124,9 @@ namespace BLL
         public Model.clsZipFile fundsecflushout(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, System.DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, System.DateTime tdMarketdate, System.DateTime tdPoadate, System.DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double interestAbove, int tnIgnoreHaircut, int tnClearstocks, int Collateraladd, double tnStocktimes, int tnEntirebank, string tcBankcode, short tnIgnorespanmaster, short tnIgnoreInstitution, int tnIngoreInactiveClient, short tnConsideralldone, int tnProcessall, int tnIncludeTurnover, System.DateTime tdIlliquiddate, int tnIgnoresebimtfclient, int tnTotaldays, int tnIgnoreProaccounts, int tnIgnoreSebimtfproduct, int tnPledgeignore, System.DateTime tdPledgedate, int tnExcludeFutureoffmarket, int tnIgnoreAdhoc, double tnMaximumretentionamount, int tnIgnorecusaaccount, int tnZeroAccount, System.DateTime tdSettlementdate, int tnOnlycreditaccount, double tnAdditionalpercentage, System.DateTime tdPayindate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientLedgerAndStockClearanceDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getExchangeDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getExchangeDetails(string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getLetterTheme(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, System.DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, System.DateTime tdMarketdate, System.DateTime tdPoadate, System.DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double interestAbove, int tnIgnoreHaircut, System.DateTime tdVoucherDate, short tnConsideralldone, int addCollateral, int benHolding, System.DateTime DematTranDate, ref string messageBody, int tnLowestratefirst, bool tlFinanceIncludemarginaccount, int tnApplyhaircuttorelstock, int tnPrintFinStat, int tnPrintDematStat, int tnBatchnumber, System.DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, int tnIncludepreviousyear, int tnIgnoreAdhoc, System.DateTime tdSettlementdate, int tnIgnorespanmaster) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSettlementmaster(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string InsertClientTransfer(string p0, string fileName, string tcExchange, string tcSettlement, System.DateTime tdTransactionDate, int tnUniqueMenuID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<string> lastchequenoAndShowCash(string tcAccounttype, string tcCashbankcode, string tcSeriescode, int tnVoucherno) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SebiReportSave(System.DateTime TransDate, System.DateTime PayinDate, string ModeofSettle, int TotalClient, string lcFileName, System.DateTime tdVoucherDate, string BatchNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -189,15 +178,8 @@ namespace BLL
     public class BLLDalvezoCMView
     {
         public BLLDalvezoCMView(Model.modUser CurrentUserObj) { }
-        public clsZipFile getClientDetailView(Model.ModClient client) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getClientView() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class BLLDalvezoInterface
-    {
-        public BLLDalvezoInterface(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile DalvezoInterface(string tcFirmNumber, System.DateTime tdStartDate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile ExportDalvezoInterface(string tcFirmNumber, System.DateTime tdStartDate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientDetailView(Model.ModClient client) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientView() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLDebitCreditNote
@@ -217,7 +199,6 @@ namespace BLL
     public class BLLDelChk
     {
         public BLLDelChk(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile DosDelChkFileCreation(string cZipFileName, string calledFor, int tnCopies, string CompName, string tcOutputFilename, DateTime tcTransactionDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDeliverybrokeragecheck(string tcSettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -264,21 +245,12 @@ namespace BLL
         public string getFinBal(string AccCode, System.DateTime startDate, int UseIntCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class BLLFranchiseeMISRpt
-    {
-        public BLLFranchiseeMISRpt(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile Fambreakupbrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string Fambrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Familycrossmonth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getMasterDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Robrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class BLLFrontEndPreference
     {
         public BLLFrontEndPreference(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetFrontendTempData() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getInstrumentData() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getInstrumentData() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.clsZipFile> getPreferenceData(Model.FEFilterParam oFEFilter, string fileName, bool applyForAllClient) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public List<clsZipFile> getPreferenceData(string fileName, Model.FEFilterParam oFEFilter, bool applyForAllClient) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertPreferenceDetails(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveData(Model.ModFEPreferenceDetails mTempSetting, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -295,8 +267,8 @@ namespace BLL
     {
         public BLLGlobalSettings(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetGlobalSelectionDetails(string selectionCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public List<clsZipFile> GetMarginDetails(string fileName, string tcPeriodicity, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireFamily, string tcFamilyfilter, int tnEntiredealer, string tcDealerfilter, int tnEntireteam, string tcTeamfilter, int tnEntireintroducer, string tcIntrofilter, int tnEntireRelationship, string tcRelationfilter, int tnEntiresubfamily, string tcSubfamilyfilter, int tnSoftwareprovider, short tnignoreswprovider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetPeriodicity(int ctclSoftwareProvider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.clsZipFile> GetMarginDetails(string fileName, string tcPeriodicity, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireFamily, string tcFamilyfilter, int tnEntiredealer, string tcDealerfilter, int tnEntireteam, string tcTeamfilter, int tnEntireintroducer, string tcIntrofilter, int tnEntireRelationship, string tcRelationfilter, int tnEntiresubfamily, string tcSubfamilyfilter, int tnSoftwareprovider, short tnignoreswprovider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetPeriodicity(int ctclSoftwareProvider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertMarginDetails(string fileName, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string QuickSave(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -307,7 +279,6 @@ namespace BLL
         public Model.clsZipFile GetDataValidtion(int lnOrderPreference, string lcFirstExchange, string lcSecondExchange, string lcOffsetAc) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetGlobaloffset(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetGlobalOffsetAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getHRTEntryDetails(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOffSetAccDetails(string lcOffsetac, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOffsetDrCr() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateGlobaloffsetMaster(Model.GlobalOffsetMasterParam vGlobalOffsetMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -318,6 +289,7 @@ namespace BLL
     {
         public BLLInterestCalc(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientName(GetCtclTerminalMaster client) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getClientName(string lcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDetails(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getIntCalcBranch() { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -331,9 +303,6 @@ namespace BLL
     {
         public BLLIntroducerMISRpt(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile Introbreakupbrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Introbrokcompmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Introbrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Introcrossmonth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLLienFund
@@ -399,6 +368,7 @@ namespace BLL
         public Model.clsZipFile Chequeexport(string lstDetailsFile, ref System.Collections.Generic.List<string> FilePath, ref string vBatchResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile createChequeZip(System.Collections.Generic.List<string> lstFiles) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCBCode(long tnBatchnumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getChequeDetails(string tcAcCode, string tcCheque, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeDetails(System.DateTime ldStartDate, System.DateTime ldEndDate, string lcMainString, string lcOownCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile PaymentBatchReInitilizaion(int tnBatch, ref string tcXmlfilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public List<Model.clsZipFile> Print(System.Collections.Generic.List<Model.PaymentDetailsSC> lst, string tcLayout, bool tnIsPlainCheque, bool tnPrintBankDetails, bool tnPause, string tcBankCode, string p_OutputType, string ctxtFileName, int tnCopies, ref string lcResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -467,8 +437,8 @@ namespace BLL
     public class BLLSettlementDetails
     {
         public BLLSettlementDetails(Model.modUser CurrentUserObj) { }
-        public string GetDataCategory() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSettlementDetails(string tcDateCategory, System.DateTime tdTransactionDate, string tcSegment) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getSettlementDetails(string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLShareRegPhy
@@ -555,24 +525,10 @@ namespace BLL
         public Model.clsZipFile createjvformat(System.Collections.Generic.List<Model.ScReciptImport> mList2, string tcxmlfilename, string tcFilepath, string tcJvseriescode, string tcDebitac, string tcNarration1, string tcNarration2, string tcNarration3, string tcNarration4, System.DateTime tdJvdate, double tnAmmount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class BllAutoReconciliation
-    {
-        public BllAutoReconciliation(Model.modUser CurrentUserObj) { }
-        public string createReceiptImportFile(string fileName, string bankCode, string bankRecoType, System.DateTime shortDate, System.DateTime workingDate, int tnPurpose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getBankCodeDetails(string bankRecoType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetBankRecoDetails(Model.AutoBankRecoParam autoBankParam, string bankRecoType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getJvDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getPayoutDateLimit(string exchangeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public List<DateTime> InsertReconcileRecords(string fileName, string bankCode, string bankRecoType, int tnIgnorecheck, int naspuniqueid) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile JvSaveDetails(string FileName, string JvSeries, System.DateTime JvDate, string JvNumber, string JvExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class BllManualReconciliation
     {
         public BllManualReconciliation(Model.modUser CurrentUserObj) { }
-        public clsZipFile getBankDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientSec(string tcBankCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetMannualRecoDetails(Model.MannualBankRecoParam MannualBankParam, string tcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMonthYearDetails(int tnStartYear, int tnEndYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveMannualRecoDetails(string tcBankrecoxmlfile, string vBankCode, System.DateTime vClearenceDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -582,6 +538,7 @@ namespace BLL
         public BllManualTransEntryMTC(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile CompanyForExchange_Booktype(string tcExchangecode, string tcBooktypecode, int tnFullstkcode, string tcDbfalias, int tnIndexorder, int tnDatasessionid, string tcMainstring, int tnAngleselection) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public int getCheckLockStatus(string tcFieldname, string tcExchange, string tcBooktypecode, int tnVallan, string tcDbfalias, System.DateTime tdFinancedate, bool tlFinance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientList(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientList(string ClientName, string BranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getClientNetRate(string tcExchcode, string tcExchangeoperation, string tcBooktypecode, int tnProductcode, string tcClientcode, string tcInternalclientcode, string tcScripcode, System.DateTime tdTransactiondate, string tcBuyselltype, double tnMarketrate, double tnStrikeprice, string tcInstrumenttype, double tnQuantity) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMasterDtls() { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -600,26 +557,6 @@ namespace BLL
         public Model.clsZipFile Exportsierra(System.DateTime tdStartdate, System.DateTime tdEndDate, int tnDatasessionid, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcOffsetaccount, int tnProductcode, string tcProducttype, string tcBackend, string tcXmlFilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class balLiquidation
-    {
-        public balLiquidation(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile DeleteFooterDetail(string lcLayoutCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetFooterDetail(string lcLayoutCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetLayoutName() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetLiqLayoutDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetLiqLetterExtraDetails(System.DateTime tdStartDate, string tcLetterName, string tcUserState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveFooterDetail(Model.Liquidation LiquidationSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdateFooterDetail(Model.Liquidation LiquidationSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllAMLProfileMaster
-    {
-        public bllAMLProfileMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getAMLDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetbllAMLLoad(System.Nullable<int> RecordNum, bool AllRecords, string tcCalledFor, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetbllAMLProfileOpr(Model.GetAMLProfileCode vAMLParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllAccountGroup
     {
         public bllAccountGroup(Model.modUser CurrentUserObj) { }
@@ -634,7 +571,7 @@ namespace BLL
     {
         public bllAccountOpeningLetter(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientListTable(System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDocument() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getDocument() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAccuredBrok
@@ -646,18 +583,8 @@ namespace BLL
     public class bllActualProLoss
     {
         public bllActualProLoss(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile BusinessVolume(string tcExchangeString, string tcProductString, int tnEntrireDate, System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile DosBusinessVolume(int tnEntireexchange, int tnEntireProduct, string tcProductCode, string tcProdDesc, string tcExchangecode, int tnEntrireDate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getActualProfitLoss(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmfilter, System.DateTime tdMarketdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDosActualProfitLoss(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, System.DateTime tdMarketdate, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getInstitutionalMArketDiffr(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, float tnEntrireDate, System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllAdditionalInform
-    {
-        public bllAdditionalInform(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getAdditionalInformation(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getKRAAdditionalGrid() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAnalystMaster
@@ -693,6 +620,7 @@ namespace BLL
     public class bllArbitrageInterest
     {
         public bllArbitrageInterest(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile Arbitrageinterest(out string CsvFileName, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, int tnIncludemargin, string tcFirmFilter, string tcClientfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Arbitrageinterest(int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, int tnIncludemargin, string tcFirmFilter, string tcClientfilter, ref string CsvFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInstturnbrokerage(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -715,14 +643,10 @@ namespace BLL
         public Model.clsZipFile getAuditClientDpAccounts(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditClientList(int tnAngleselection, string tcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditClientMaster(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getAuditCollateralDetails(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, int tnCollType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getAuditDeliveryDtls(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditDemat(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcAccountFilter, int tnIgnoreacctopname, int tnAcctorOperator, string tcExchangefilter, string tcBooktypefilter, string tcSettlementfilter, string tcOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getAuditFatcaDetails(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditFirmBehaviour(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcAccountcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditFrontEndLimit(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditHavala(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getAuditJobbingDtls(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditJournal(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcOperatorCode, int tnVoucher, string tcVoucherFrom, string tcVoucherTo, int tnVoucherDate, int tnSortingFilter, string tcOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditLockTable(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditMasterDtls() { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -744,7 +668,6 @@ namespace BLL
         public bllAuditBranchMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getAuditBranchMaster(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, int tnSelectioncriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditReceiptRequest(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, int tnEntireOperator) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getAuditTransactionChanges(System.DateTime vAuditStartDate, System.DateTime vAuditEndDate, int vOperator, string vAccountFilter, int vIgnoreAcctOpnName, int vAcctorOperator, string vExchangeFilter, string vBookTypeFilter, string vSettlementFilter, string vOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAuditClientBrokerage
@@ -759,7 +682,6 @@ namespace BLL
         public bllAuditDailyHit(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DailyHit(Model.modDailyHitParam DailyHitParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile EntireMenuOperatorLoaded(System.DateTime dtFromDate, System.DateTime dtToDate, string cSoftwareType, string cFiredFrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SoftwareType() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAutoBeneficiary
@@ -770,37 +692,11 @@ namespace BLL
         public string SaveAutobentransfer(string tcXmlFilename, System.DateTime tdTransactiondate, string ExchBooktypeFilter, int tnPledgetransfer, string tcPledgeedpcode, string tcPledgeedpid, string tcEntrydoneat, int tnPoaaccounttransfer) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllAutoBrTransTransfer
-    {
-        public bllAutoBrTransTransfer(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile CheckActiveInactiveClients(string Clientcode, string Calledfrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile fngetclientnetrate(string lcFileName, string ReplaceCode, int ReplaceProdcutCode, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getBrTrnClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string tcOption, System.DateTime tdTransactiondate, string lcFilter, int tnRecalculatebrokerage, Model.ModAutoBrTransTransfer loRow) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getOFSTrntrfdet(System.Collections.Generic.List<Model.getSettlementMaster> mList, System.DateTime tdTransactiondate, string tcClientcode, string tcScripcode, string tcBuysell, string tcAllocationmethod) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getTransactionDataforBrTransfer(string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcTerminalfilter, int tnInstitutionalmarker, string tcProductfilter, string tcTransactiontype, string tcTerminalcodefilter, string tchecklockstatus, string tcTradenumber, string tcTradesource, string tcCpCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setClienttradesforbrtrf(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdateClDailytranedit(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcXmlfile, string tcTrantype, string tcClearexchcode, string tcClearbooktypecode, int tnClearsettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdateOfsTrftran(System.Collections.Generic.List<Model.getSettlementMaster> mList, string tcXmlfile, string tcClientcode, string tcScripcode, System.DateTime tdTrandate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllAutoCshBnk
-    {
-        public bllAutoCshBnk(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile fnClientValidate(string p_str, string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getChequeDetails(string tcAcCode, string tcCheque, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getClientDetails(int tnRowHandle, string tcClientCode, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientFilter(int tnCorrelate, string tcSeriesBrCode, string tcSearchFilter, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile UpdateAutoCashBank(string p_ComionStr, string p_LoginDet, string p_Str, ref string p_msg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllAutoDematModification
     {
         public bllAutoDematModification(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DirectClientDetails(string tcClientCode, string tcDircCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DpCodedpIDDepository(string tcClientCode, string tcDpCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getAutoDematModiCllist(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getAutoDemattradesforedit(string tcDematsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcMethod, string tcTrantype, string tcDepository, string tcExcashsettlementfilter, string tchecklockstatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getParticularClientDetails(int vAngle, string vClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string setClienttradesforModi(string lcFileName, string lcDematOptionType, string lcDematTransactionType, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -834,30 +730,16 @@ namespace BLL
     public class bllBackOffice
     {
         public bllBackOffice(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getBackOfficeI(string tcClientCode, string tcClientName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBackOfficeII(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBackOfficeIII(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBasicDataIV(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBrokerage(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientStatus(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getGenOptionI(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getGenOptionII(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getGenOptionIII(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getGenOptionIV(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getGenOptionV(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getGenOptionVI(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getJointHolder(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getReferenceMaster(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSmsInfo(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getUccDetails(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getUserDefine(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getUserDefineDetailII(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBankMaster
     {
         public bllBankMaster(Model.modUser CurrentUserObj) { }
-        public clsZipFile getBankSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBankmaster(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetBankMasterLoad(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBankSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetNotesPrefix(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetNotesPrefix(int count, List<string> RoleButton, int? RecordNum, out bool AllRecords, out string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetBankMaster(string Oowncode, string Fibsacct, string Address1, string Address2, string Address3, string City, int Pincode, int AccountNoLength, string RTGSBankName, string PaymentMode, string UserAction, string CODINBANKCODE, string CLIENCODE, int NMAPPING, int NDUALMAPPING, int NATOMBANK, string CATOMBANKCODE) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -875,6 +757,7 @@ namespace BLL
     public class bllBankRecFile
     {
         public bllBankRecFile(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetDetailsforBankRecFile() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBankRecoStatement
@@ -896,37 +779,22 @@ namespace BLL
     public class bllBankRecoVoucherDate
     {
         public bllBankRecoVoucherDate(Model.modUser CurrentUserObj) { }
-        public string UpdateBankRecoVoucher(Model.BankRecoVoucherDateRequestSC objBankRecoVoucherDateRequestSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateBankRecoVoucherDate(Model.BankRecoVoucherDateRequestSC objBankRecoVoucherDateRequestSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBasketBreakup
     {
         public bllBasketBreakup(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getArbitrialCloseOut(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstArbitrialCloseOut) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetAuditNotionalMF(System.DateTime tdFromDate, System.DateTime tdToDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBasketBreakup(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, System.DateTime OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBranchCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getCommodityDelivery(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public int getHavalaCopy(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, ref string message) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getNoDmtDelivery(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstNoDmtDelivery, System.DateTime tdTransDate, ref string message) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getProductStockMovement(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstProductStockMovement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getShortageTradeFile(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstShortageTrade) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetSolvazaScrip(System.DateTime tdFromDate, System.DateTime tdToDate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBenToClient
     {
         public bllBenToClient(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile bentoclientDetails(out string POADate, out string FinDrCr, System.DateTime TranDate, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile bentocliformula(System.DateTime tdFinupto, short tnIncludefobal, System.DateTime tdEffectivedate, int tnIgnorefirmnumber, int tnProductselection, int tnProductcode, int tnClearbalance, System.DateTime tdHoldingupto, double tnHaircut, System.DateTime tdPoadate, System.DateTime tdPayoutdate, string tcXmlFile, string tcReqXmlfile, string tcDematdetails, int tnIgnorevalfactor, double tnIgnoreamount, double tnStockholddr, string tcFirmFilter, bool tlRequested, string ExcelFileName, int tnExcludeMutualfund, int tnPoaEffectivedate, System.DateTime tdPoaEffectivedate, int tnIncludemargin, int tnIncludecollateral, int tnAddPurchasehaircut, int tnExcludespanfortimes, int tnOnlyFinance, int tnIgnorepursales, int tnValfactorfirst, int tnTransfermodeclearance, System.DateTime tdSpandate, bool tnCusaccount, string lcOptionName, int tnAscendingorder, int tnchkExcludeSEBIMTFLedger, int tnIncludecashmargin) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string bentocliinsert(string tcExchcode, string tcBooktypecode, int tnSettlement, System.DateTime tdExecutiondate, string tcReasonfortransfer, System.DateTime tdTransferdate, string tcXmlFile, int tnMarformula, string tcOption, System.DateTime tdTodaydate, bool tlGeneratepledgerequest, bool tlGenerateonlyotp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile bentoclimarginformula(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnLoginfirm, string tcSeries, int tnClitypeusd, int tnProdtypeusd, int tnBdrcodeusd, int tnClicatusd, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdCommoditydate, string tcComFirmnumber, double tnSchemeper, int tnDelayedpaycharges, int tnDpcharges, System.DateTime tdDpstartdate, System.DateTime tdDpenddate, double tnBentopoolcharge, double tnIntercharge, double tnOffmarket, System.DateTime tdMarketdate, int tnInpercentage, int tnBothside, int tnPerscriponlyonce, string tcDematfilter, int tnIgnoremaxlogic, int tnExcludepoa, string tcXmlFile, string tcReqXmlfile, bool tlRequested, string ExcelFileName, int tnSpanchargecode, int tnFuturereceipt, int tnExcludeSuspendedscrip, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, int tnTransfermodeclearance, int tnIgnorecusaaccount, int tnage, int tnIgnorePOAValuation, int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreFundedstocks, int tnExcludeSebimtfledgerbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllBeneficaryCharges
-    {
-        public bllBeneficaryCharges(Model.modUser CurrentUserObj) { }
-        public string bllBenChargesFill(string pOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile BookTypeCode(string ExchCode, string FirmNumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBeneficiaryDivAllocation
@@ -937,10 +805,11 @@ namespace BLL
         public Model.clsZipFile getipoallocation(int tnDatasessionid, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDp29file, System.DateTime tdTransactiondate, string tcBooktype, string tcExchangeOperation, bool IsNsdl, int IsDP28file) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetLastseriesnumber(string tcSeriescode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public int GetLockstatus(System.DateTime tdJvdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetMasterDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMasterDetails(string tcSoftwareType, string tcOperator) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSearchClientlist(string tcFirmnumber, string tcFiltercond, string tcBranchFilter, string tcSubstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile JvExportforBenDiv(string tcXmlfilename, string tcScripcode, string tcScripname, string tcJvnumber, int tnUseseries, string tcDebitaccode, string tcExchCode, string tcNarraion1, string tcNarraion2, string tcNarraion3, string tcNarraion4, string tcSeriscode, string tcSeriestag, System.DateTime tdUpdatedt, System.DateTime tdJvDate, int tnMarkDebitqty, double tnRatepershare, bool tbBeneficiarydiv, bool lbScripimport, string tcTdsaccount, double tnTdsrate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.String saveipoalloc(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcScripcode, string tcXmlFile, System.DateTime tdTransactiondt, double tnMarketrate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string saveipoalloc(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcScripcode, string tcXmlFile, System.DateTime tdTransactiondt, double tnMarketrate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBeneficiaryHolding
@@ -1043,16 +912,7 @@ namespace BLL
         public Model.clsZipFile getBonusallcdet(System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcExchange, string tcBooktypecode, int tnSettlement, string tcscripcode, int tnStartratio, int tnEndration, System.DateTime tdUptodt, int tnAvoidfraction, string strOption, bool tlAllocatebyqty, bool tlPoastock, int tnPoolaccount, System.DateTime tdStartdate, System.DateTime tdEnddate, System.Collections.Generic.List<Model.ScripDataSC> mScriplist, bool tbOnlyPOA, int tnAngleselection, bool tlOnlyPool) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getLiquidbees(string tcXmlfilename, string tcExchange, string tcBooktypecode, int tnSettlement, string tcScripcode, System.DateTime tdUptodt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMasterdetforBonus() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getScripDemerger(System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcScripcode, string tcExchange, string tcBooktypecode, int tnSettlement, System.DateTime tdUptodt, bool tlMaincompanyclosure, bool tlPoastock, bool tlOnlyPOA) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getScripDemergerSave(System.DateTime tdUpdate, string tcExchcode, string tcBooktypecode, string tcTranBooktypecode, int tnSettlement, string tcScripcode, string tcXmlfile, int tnMaincompanyclose, string tcPOABooktypecode, bool tlPoastock, System.DateTime tdEntrydate, bool tlOnlyPoastock, int tnOpensettlement, System.DateTime tdPOADate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Object saveLiquidbees(string tcXmlfile, string tcExchcode, string tcBooktypecode, int tnSettlement, System.DateTime tdUpdate, string tcScripcode, string tcTranBooktypecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllBranchCTCLlimit
-    {
-        public bllBranchCTCLlimit(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcBranchCTCLimit(BranchCTCLimitParam vGetProcBranchCTCLimit, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBranchCTCLimit(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBranchMaster
@@ -1097,16 +957,6 @@ namespace BLL
         public Model.clsZipFile InsertBrokTypeData(string tcfilename, string flag, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllBrokerageSharing
-    {
-        public bllBrokerageSharing(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetBrokerageSharingBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetBrokerageSharingUpdate(Model.BrokerageSharingMasterParam vBrokerageSharingMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetBrokerageSharingView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDosBrokerageSharing(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getNRIFileExpClient(bool llUCCCategory, string tcFilterString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllBrokerageVariation
     {
         public bllBrokerageVariation(Model.modUser CurrentUserObj) { }
@@ -1126,17 +976,12 @@ namespace BLL
         public Model.clsZipFile getPledgeCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPledgeDetails(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPledgeDtlsDosfile(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, string tcFileName, int tnCopies, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getUnMarkPledgeStock(string tcPledgeCode, string tcScripCode, string tcincludemarginacc, string tcclearbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveData(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, double tnBrFund, double tnStockValue, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveModifyPledgeeCode(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveUnMarkPledgeStock(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string submodifyPledge(List<modUnMkPledgeStk> lstsubmodifypledge) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBuyInReversal
     {
         public bllBuyInReversal(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetBuyInData(Model.BuyInReversalparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveBuyinReversal(System.Collections.Generic.List<Model.BuyInReversal> listBuyinRev, Model.BuyInReversalparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1145,7 +990,7 @@ namespace BLL
         public bllCTCLTemplateMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile fillBuySell() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCTCLTemplateInstrumentDet() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getCTCLTemplateMasterGrid(System.Nullable<int> InstTempID, string InstTempCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCTCLTemplateMasterGrid(out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> InstTempID, string InstTempCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCTCLTemplateMasterView(System.Nullable<int> vRecordnumber, bool AllRecords, string tcCalledFor, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getCTCLTempMasterSaveData(string vMasterGrid, string vMasterData, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile LoadEquateData(string Segment, string Code, string Symbol, string Series, string InstrumntName, string ExpiryDate, string OptionType, int StrikePriceFrom, int StrikePriceTo, bool DateChange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1158,7 +1003,10 @@ namespace BLL
         public bllCTCLterminal(Model.modUser CurrentUserObj) { }
         public string ExProcCTCLterminal(Model.CTCLterminalParam vGetProcCTCLtermParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCTCLterminal(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCTCLTerminalLoad(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCTCLTerminalOpr(GetCtclTerminalMaster vCTCLParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosCTCLTerminal(string tcfilename, int tncopies, int tnFileType, string tcFirmname, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getWholeCTCLTerminal(string tcOptionName, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCWNonTradeDays
@@ -1173,6 +1021,9 @@ namespace BLL
     {
         public bllCarryForwardBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetCarryForwardBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCarryForwardBrokerageUpdate(Model.CarryForwardBrokerageParam vCarryForwardBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCarryForwardBrokerageView(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosCarryForwardBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCashBankChkrMaker
@@ -1195,15 +1046,8 @@ namespace BLL
     public class bllCashBankPayDetails
     {
         public bllCashBankPayDetails(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile CashBankProcedure(Model.CashBankParam vCashBankParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile fnVoucherClientValidate(string p_str, ref string p_msg, ref string lcCode, ref string AccBankDet, ref string GSTDet, bool VouIncFirst, string Mode, int ApplyGST, string ServiceSate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getCashBankEdit(string vVoucherNO, string Mode, string tcFinyear, ref string vCBDetail, ref string ContraDetail, ref string CheckerMaker, string p6) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCashBankPayDetails(string vOpt, string Mode, ref string vCBDetail, ref bool AllowSplJv, ref string BankBalance, ref string DefBranch) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getJournalEdit(string vVoucherNO, string Mode, string InvoiceNo, string tcFinyear, ref string vJVDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getLastChqNoWithDRCR(string AccountCode, string SeriesCode, ref int LastChqNo, ref string BankBalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string JournalProcedure(Model.JournalParam vJournalParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Personalbalance(string vClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string showCash(string tcCashbankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCashBankRegi
@@ -1229,10 +1073,11 @@ namespace BLL
     public class bllCashCompanyMaster
     {
         public bllCashCompanyMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetCashCompanyMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCashCompanyMasterUpdate(Model.CashCompanyMasterParam vCashCompanyMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetCashCompanyMasterView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref int SearchRecNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDosCashCompanyMaster(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCashCompanyMasterDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCashCompanyMasterUpdate(Model.CashCompanyMasterParam vCashCompanyMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCashCompanyMasterView(out int vCount, out int SearchRecNo, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosCashCompanyMaster(out string p_OutputType, string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SearchCashCompanyMaster(string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchCashCompanyMaster(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1283,16 +1128,10 @@ namespace BLL
     {
         public bllCategoryMaster(Model.modUser CurrentUserObj) { }
         public string ExProcCategoryMast(Model.CategoryParam vGetProcCategoryParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCategoryDetails(out System.Collections.Generic.List<string> RoleButton, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCategoryDetails(string Option, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertUpdateAppPerson(int Noptionprovider, string Cregionhead, string Crmchead, string Cceohead, string Cstockhead, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertUpdateChqRetMaster(string returncode, string statusI, string statusII, string statusIII, string Finalstatus, int DefaultStatus, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllChExecDate
-    {
-        public bllChExecDate(Model.modUser CurrentUserObj) { }
-        public string GetChangeExecdateDet(string tcDepository, string tcExchangecode, int tnEntireserialno, long tnStartserialno, long tnEndserialno, System.DateTime tdOldExecutiondate, int tnOnlybentoclient, int tnPledgeinstruction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveChangeExecDate(System.DateTime tdNewExecutiondate, string FileName, int tnPledgeinstruction, string tcOptionType, string tcCurrentstatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCheckSettingOption
@@ -1307,14 +1146,10 @@ namespace BLL
         public Model.clsZipFile getBankListSearch(string str2) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBankName() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetbllChqBookLoad(int? RecordNum, bool AllRecords, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getChequeDosFile(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetChqBookDetails(GetChequeBookMaster param, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getWholeChequeBookbll(string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllChequeDishonour
-    {
-        public bllChequeDishonour(Model.modUser CurrentUserObj) { }
     }
 
     public class bllChqRetAuditDetails
@@ -1328,7 +1163,7 @@ namespace BLL
         public bllChqRetDetails(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getChqRetDetails(Model.modChqRetDetailsparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<string> getLastRowCbox() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getStatusMemoDetails(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getStatusMemoDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveChqRetDetails(System.Collections.Generic.List<Model.modChqRetDetails> list, Model.modChqRetDetailsparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1420,7 +1255,6 @@ namespace BLL
     public class bllClientInformation
     {
         public bllClientInformation(Model.modUser CurrentUserObj) { }
-        public string CheckDuplicateValue(string vDuplicateValue, string vCheckFor) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ClientMasterUpdate(string FileName, string UserAction, Boolean IsInstitutionMaster) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBankandDpDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBenMasterDetail(string cdpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1440,9 +1274,9 @@ namespace BLL
         public Model.clsZipFile getDuplicateDetails(string ClientCode, string TerminalCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDuplicatePan(string PanCardNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDuplicateTerminal(string ClientCode, string TerminalCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getEditRec(int RecordNo, out string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getEditRec(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getExtraDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getFatcaDetails(int RecordNo, out string Clientcode, string TabOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getFatcaDetails(int RecordNo, ref string Clientcode, string TabOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmBehviour() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getGroupingDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getGroupingDetails(int RecordNo, string Clientcode, string GrpCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1464,8 +1298,6 @@ namespace BLL
         public Model.clsZipFile getSearchClientDtls(string lcfilter, string SingleClData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSegmentProductDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSmsUserDefineDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getUserdefinedModirec(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile UpdateCluserdefined(string tcClientcode, Model.UserdefinedDetailsSC mUserDefine) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientMasterBrokerage
@@ -1475,12 +1307,6 @@ namespace BLL
         public string GetBrokUpdate(Model.CliMasterParam vUccParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetChargeCodeMaster(string Tablename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object GetClientBrokDetails(Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, string TableName, out int vCount, out string[] RoleButtonArrey, string brcode, string familycode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllClientMasterImport
-    {
-        public bllClientMasterImport(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getClientImport(string tcFilename, int tnEmailstatus, string tcBendpcode, string tcBendpid, int tcTotalRec, int tcSucessRec, decimal tcRecPrec) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientOpeningDate
@@ -1507,9 +1333,9 @@ namespace BLL
     public class bllClientRiskTemplate
     {
         public bllClientRiskTemplate(Model.modUser CurrentUserObj) { }
-        public string getClientriskData(bool RecAddClient, int tnIgnoreswprovider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskDetails(System.Nullable<int> RecordNum, bool AllRecords, ref int count, bool RecAddClient) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskDetailsBrowse() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientRiskTemplate(out int count, System.Nullable<int> RecordNum, bool AllRecords, out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskTemplate(System.Nullable<int> RecordNum, bool AllRecords, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFilterData(int tnignoreswprov) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMarginType() { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1535,12 +1361,7 @@ namespace BLL
     {
         public bllClientScripBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientScripBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetClientScripBrokerageUpdate(Model.ClientScripBrokerageParam vClientScripBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientScripCompany(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetClientScripnName(string tcSearchType, string tcSearchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetClientScripView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string lcScripCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDosClientScripBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SearchClientScripBrokerage(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientScripBrokerageView(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcScripCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientSpanMargin
@@ -1593,13 +1414,12 @@ namespace BLL
         public string CheckActiveBranch(string lcBranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile FillBranchLookup() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCodeChangeConstraints() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCodeChangeUpdate(Model.ModClientCodeChange vCodeChangeParam, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCodeChangeUpdate(Model.ModClientCodeChange vCodeChangeParam, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDetailsfromImport(string OptionName, List<Model.ModClientCodeChange> lstClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDetailsfromtblbrchreq(System.DateTime ldStartDate, System.DateTime ldEndDate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripCode(string tcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile InsertCodeChange(string FileName, string optionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string[] RoleCheck(out string[] RoleButtonArrey, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SearchAccount() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchAccountTable(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1608,8 +1428,8 @@ namespace BLL
         public bllCommoditySpecific(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetCommoditySpecificBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCommoditySpecificExtraDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCommoditySpecificUpdate(Model.CommoditySpecificParam vCommoditySpecificParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetCommoditySpecificView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCommoditySpecificUpdate(Model.CommoditySpecificParam vCommoditySpecificParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCommoditySpecificView(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCommodityTurnOver
@@ -1617,8 +1437,8 @@ namespace BLL
         public bllCommodityTurnOver(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetCommodityTurnOverBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCommodityTurnOverExtraDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCommodityTurnOverUpdate(Model.CommodityTurnOverParam vCommodityTurnOverParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCommodityTurnOverView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCommodityTurnOverUpdate(Model.CommodityTurnOverParam vCommodityTurnOverParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCommodityTurnOverView(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCompBookTyp
@@ -1628,8 +1448,7 @@ namespace BLL
         public clsZipFile getCouriermaster(string tcOrdercriteria, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getCouriermasterdaytoday(string tcOrdercriteria, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripCodedetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int Count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getScripexbooktype(string tcScripcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getScripexbooktype(string tcCode, string tnMarket, string tcScripcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getScripexbooktype(string tcScripcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertUpCorierDispatch(string CourierFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string Scripexbooktypeadd(string tcScripcode, string tcScripxmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ScripSearch(string tcmainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1639,14 +1458,6 @@ namespace BLL
     {
         public bllConfirmStatement(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getConfirmStatementDosFile(string ClientCode, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria, Model.ConfirmStateFilterCriteria objConfirmStateFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllConsolidatedScripBrokerage
-    {
-        public bllConsolidatedScripBrokerage(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetConsolidatedScripBrkBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetConsolidatedScripBrokerageUpdate(Model.ConsolidatedScripBrkParam vConsolidatedScripBrkParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetConsolidatedScripView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllContractControl
@@ -1686,12 +1497,15 @@ namespace BLL
         public bllContracts(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile Contdigitalclifilter(System.DateTime tdTransactiondate, int tnAngleselection, int tnDatasessionid, string tcClientfilter, string tcClientnamefilter, string tcDigitalprovider, int tnPrintonlybounced, int tnPrintonlyFailures, string tcCashsettlementfilter, string tcFosettlementfilter, int tnIgnoreeconfirm, int tnIgnoreFamily, int tnMergecontract, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, string tcContractselfilter, int tnIgnoresubbroker, string tcFileLocation, int tnIgnoreinstitution, int tnSegment) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile derivativescontract(string tcExchangecode, string tcBooktypecode, string tcGroupName, int tnSettlement, string tcClientfilter, System.DateTime tdTransactiondate, int tnPrintbouncedcontract, int tnOnlyfailures, int tnAnglselection, bool tlContbillcombine, string tcExchangeOperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcCliinstfilter, string tcStartClientCode, string tcEndClientCode, string ReportType, System.Collections.Generic.List<Model.getSettlementMaster> _SelectedSettle, int tnIgnoreinstitution, out object ds, out string vXmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile DigtalContractSave(System.Collections.Generic.List<Model.DigitalContract> _DigCont) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCALTATRAContractSpecification(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcScripmasterfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCorporateCtctlDealer
     {
         public bllCorporateCtctlDealer(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetBranchDealerCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetCorporateCTCLDealer(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCorporateCTCLDealer(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetCorporateCTCLDealer(string CTCLGroupCode, string CTCLDealerCode, string CTCLCurrDealerCode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1724,31 +1538,11 @@ namespace BLL
         public Model.clsZipFile GetCreditDetailsMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllCtclTerminalMaster
-    {
-        public bllCtclTerminalMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile CtclTermMappingUpdate(string tcOptionType, string tcExchange, string tcTerminal, string tcTerminalID, string tcDealercode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetbllCtclTerminalLoad(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientListSearch(int angle, string str2) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientName(GetCtclTerminalMaster client) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getCTCLDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCTCLTerminalOprbll(Model.GetCtclTerminalMaster vCTCLParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getWholeCTCLDetailsbll(string tcOptionName, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllCustodialMarkUnmark
     {
         public bllCustodialMarkUnmark(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getCustodialMarkupdetails(Model.modCustodialMarkUnmarkparam param, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveCustodialMark(System.Collections.Generic.List<Model.MarkUnmarkDetails> listMarkUnmark, Model.modCustodialMarkUnmarkparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllCustodian
-    {
-        public bllCustodian(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcCustdionMast(Model.CustodianParam vGetProcCustodianParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientList(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getCustodian(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCustodianDVPTradeBreakup
@@ -1783,9 +1577,7 @@ namespace BLL
         public Model.clsZipFile getMiscDetails(string tcClientCode, Model.MISCDetails MISCDataContext) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNSDLParam(string Clientcode, bool vIsFinanciaYear, bool vIsDpDetails, bool vIsHoldingDates, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile IVRLogDetails(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Threading.Tasks.Task<Model.clsZipFile> IVRLogDetailsAsync(System.DateTime tdStartDate, System.DateTime tdEndDate, string LDClientCode, string CDSLCode, string NSDLCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Nbfcctrl(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Threading.Tasks.Task<Model.clsZipFile> NbfcctrlAsync(int tnClearbalance, int tnClearstocks, string tcFirmFilter, System.DateTime tdPoadate, System.DateTime tdFinancedate, System.DateTime tdMarketdate, int tnTransfermodeclearance, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile NSDLClientInformation(string p_ClientCode, bool p_IsHolding, bool p_IsTransaction, bool p_IsLedgerBalance, bool p_IsInstruction, bool p_IsFees, bool p_IsSignature, bool p_IsDemat, bool p_IsRemat, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, bool vCDSLAllHolding, System.DateTime vCDSLFromDate, System.DateTime vCDSLToDate, ref byte[] vSignature, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile NSDLClientInstructions(string p_ClientCode, System.DateTime p_FromInstructionDate, System.DateTime p_ToInstructionDate, int p_FormSlipNo, int p_ToSlipNo, string p_SettlementNo, int p_InstructionsType, string p_FinancialYear, bool IsNSDL, int vFirmNumber, string vDp_ID, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile NSDLClientWiseHolding(System.DateTime p_HoldingDate, System.DateTime p_ClosingDate, string p_FromClientCode, string p_ToClientCode, string p_FinYear, bool p_Ledgerbal, bool p_NoHolding, bool IsNSDL, int vFirmNumber, string vDp_ID, ref string vError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1807,6 +1599,7 @@ namespace BLL
         public bllDebarredEntity(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDebarredAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDebarredDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetDebarredEntity(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateDebarredEntity(DebarredEntityParam vDebarredEntity, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1814,23 +1607,17 @@ namespace BLL
     {
         public bllDebtCredtAgeing(Model.modUser CurrentUserObj) { }
         public string DebtCrdtSave(string p_Str, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDebtCredtAnalysis(int tnDatasessionid, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, string tcDbfalias, int tnAngleselection, double tnAmount, string tcBackend, int tnIgnorefirmnumber, string tcMainstring, string tcSubstring, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnTotaldays7, int tnTotaldays8, int tnTotaldays9, int tnTotaldays10, int tnTotaldays11, int tnTotaldays12, System.DateTime tdMarketDate, System.DateTime tdPoadate, int tnAgeingasperLD, string tcFirmfilter, string tcActiveClients, ref string p_Error, ref string lcXmlFileName, ref string[] RoleButtonArrey, ref string tcSebiageingdate, string tcColumnHeader, int tnIncludepreviousyear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDebtCredtAnalysis(int tnDatasessionid, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, string tcDbfalias, int tnAngleselection, double tnAmount, string tcBackend, int tnIgnorefirmnumber, string tcMainstring, string tcSubstring, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnTotaldays7, int tnTotaldays8, int tnTotaldays9, int tnTotaldays10, int tnTotaldays11, int tnTotaldays12, System.DateTime tdMarketDate, System.DateTime tdPoadate, int tnAgeingasperLD, string tcFirmfilter, string tcActiveClients, ref string p_Error, out string lcXmlFileName, out System.Collections.Generic.List<string> RoleButton, out string tcSebiageingdate, string tcColumnHeader, int tnIncludepreviousyear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getMasterDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMasterDetails(string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDelSebiPayout
     {
         public bllDelSebiPayout(Model.modUser CurrentUserObj) { }
-        public string CompanyIssueDetails(System.Collections.Generic.List<Model.ScripIssueSizeSC> lstCompIssueDet, string tcExchangeCode, string tcMainfilename, long lnFilesize) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile companyIssueSizeforNSE(string tcfilename, string tcExchangeCode, string tcMainfilename, long lnFilesize) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile FOGetExchList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<string> GetClientAnnexure(string tcExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetFOContractMultiplier(string tcfilename, string tcExchangecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSebiMtfdata(string tcExchange, string tcfilename, string tcOperation, out string cMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertSebiPayout(Model.DelSebiPayout listSeb) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<string> RoleCheck(ref string tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile UpdateCheckSQL(int CheckAccountGroup, int CheckAccount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdateFirmName(string tcoldfirmname, string tcnewfirmname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDeleteDematDetail
@@ -1843,28 +1630,20 @@ namespace BLL
         public string updateLockUnlock(string tcLockUnlockfile, int chkDinCrit, System.DateTime dtCBRec, System.DateTime dtCBPay, System.DateTime DtJouEntry) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllDeleteStockTransfer
-    {
-        public bllDeleteStockTransfer(Model.modUser CurrentUserObj) { }
-        public bool getDeleteStockTransfer(int nAngleselection, string cDematsettlementfilter, System.DateTime dStartdate, System.DateTime dEnddate, string cScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setDeleteStockTransfer(string cTradexmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllDeliveryBrokerage
     {
         public bllDeliveryBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDeliveryBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, string tcCalledFor, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDeliveryBrokerageUpdate(Model.DeliveryBrokerageParam vDeliveryBrokerageParam, string UserAction, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDeliveryBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDosDeliveryBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDeliveryBrokerageUpdate(Model.DeliveryBrokerageParam vDeliveryBrokerageParam, string UserAction, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDeliveryBrokerageView(out int vCount, out double vMaxBrok, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosDeliveryBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDeliveryRequest
     {
         public bllDeliveryRequest(Model.modUser CurrentUserObj) { }
-        public string getBranchList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClient(out string ClientExistMessage, out string TransDateCheck, string ClientCode, string BranchCode, string OptionCalled) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClient(string ClientCode, string BranchCode, string OptionCalled, ref string ClientExistMessage, ref string TransDateCheck) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientList(string ClientName, string BranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDeliveryRequest(string ClientCode, System.DateTime transactiondate, string PanNumber, int tnEntirerefno, string tcReferencenumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDPCodes(string ClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.String InsertUpdateDeliveryRequest(byte[] deliveryParameter, Model.DeliveryRequestEntity deliveryRequest) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1882,28 +1661,9 @@ namespace BLL
         public Model.clsZipFile DirectPayoutupload(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, string tcPayinpayoutsettlementfilter, string tcExCashsettlementfilter, string tcDematdetails, string tcFilename, string tcFileDirectory, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDepository, System.DateTime tdLedgerupto, string tcNodeliverysettlementfilter, string tcExchangeOperation, System.DateTime tdNextSettleDate, int tnSettlementtype, string tcMainFilename, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlisttable(string tcMainfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.ModDematDetails getClientmasterdetails(string tcExchangecode, string tcClientcode, int tnProductcode, string tcDepository, System.DateTime tdLedgerupto) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getSharesDematDetails(Model.ScripWiseDematDetailsparam param, int tnAngleSelction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Payoutupload(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, string tcPayinpayoutsettlementfilter, string tcExCashsettlementfilter, string tcSource, string tcDematdetails, string tcFilename, string tcFileDirectory, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDepository, System.DateTime tdLedgerupto, System.DateTime tdTransactiondate, System.DateTime tdTransactionplus2date, System.DateTime tdBuyindate, string tcPayoutallocation, string tcNodeliverysettlementfilter, int tnNextsalesdeliveryfirst, int tnTilldateholding, System.DateTime tdHoldingupto, int tnGrossPayin, bool DeleteDP89, int tnSettlementtype, string tcIgnorePayinpayoutsettlementfilter, int tnDp57enabled, int tnMultidp, string tcOddlotBooktypecode, int tnOddlotSettlement, int tnAdjustPledgeqty, System.DateTime tdPledgedate, string tcMainFilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SavePayoutupload(string tcSource, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDepository, System.DateTime tdTransactiondate, string tcPayoutxmlfile, int tnHoldalwaysclear, System.DateTime tdPayoutdate, string tcDematdetails, System.DateTime tdDeliveryoutdate, bool tlDirectupload, int tnBlockrecord) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllDematShareDeletion
-    {
-        public bllDematShareDeletion(Model.modUser CurrentUserObj) { }
-        public string CheckSettlementLockForDelete(System.Collections.Generic.List<Model.getSettlementMaster> tcSettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDematTransactionData(string tcDematsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcMethod, string tcTrantype, string tcDepository, string tcExcashsettlementfilter, string tchecklockstatus, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getPhysicalSharesForDelete(string tcPhysicalsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SavePooltoPooltransfer(string tcXmlFilename, System.DateTime tdExecutiondate, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setDelteFileName(string lcFileName, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setPhysicaltradesfordelete(string tcXmlFilename, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllDematshareInOutEdit
-    {
-        public bllDematshareInOutEdit(Model.modUser CurrentUserObj) { }
-        public string getDematShareEditionDet(Model.modDematshareInOutEdit param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDematShareEditionDetZoom(Model.DematshareInOutEditDet listDematEditition) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveDematShareEditionDet(Model.DematshareInOutEditDet listDematEdititionparam, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listDematEditition, Model.modDematshareInOutEdit param, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listdeleteditems) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDerivativeMVM
@@ -1911,7 +1671,6 @@ namespace BLL
         public bllDerivativeMVM(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetbllDerivativeMVMLoad(System.Nullable<int> RecordNum, bool AllRecords, string OptionName, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMVMDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getSecurityName(string SecurityCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTelnoFen(string SearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetDerivativeMVMMarginOpr(string exchange, string securitycode, System.DateTime appdate, double margin, double AdditionalLong, double AdditionalShort, double SpecialLong, double SpecialShort, System.DateTime ExpiryDate, double ctxtASMmar, string OptionName, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1928,15 +1687,6 @@ namespace BLL
         public string SetbllDerivativeMarketOpr(string icinternalcode, string icscripname, string icscripcode, string icdemat, string icinstrutype, int inmultiplier, System.DateTime idexpirydate, int infoperiod, string iccashsearchcode, int inbaseunit, string icunitofmeasurement, string icunitoftrading, long intradeablelot, double inpricenumerator, double inpricedenominator, double inGeneralnumerator, double inGeneraldenominator, string icBloombergcode, string icCusipcode, string icSeedolcode, string icReuterscode, int inCommodityT2T, string icExcludeSTT, string icExchstockdetail, int inRssFee, int inagricommodity, string icnowcommoditygroup, int inphysical, string icshortscripname, string icexchangetoken, string icclearingcode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllDigitalContract
-    {
-        public bllDigitalContract(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile DigtalContract(System.Collections.Generic.List<Model.DigitalContract> _DigCont) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile DigtalContractSave(System.Collections.Generic.List<Model.DigitalContract> _DigCont) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getDigitalContract(string Clientcode, System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDigitalContractClient(System.DateTime StartDate, System.DateTime EndDate, string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllDigitallySignedReports
     {
         public bllDigitallySignedReports(Model.modUser CurrentUserObj) { }
@@ -1949,11 +1699,8 @@ namespace BLL
     public class bllDirectClientMaster
     {
         public bllDirectClientMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcDirectClientMast(Model.DirectClientMParam vGetProcsDirectclientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDiectDPmaster(string DPMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDosDirectClientMaster(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetInstitutionalClient(string ClientMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetMainClient(string ClientMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDirectClientMasterDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosDirectClientMaster(out string p_OutputType, string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDirectPayout
@@ -1971,6 +1718,7 @@ namespace BLL
     public class bllDistinctValuation
     {
         public bllDistinctValuation(Model.modUser CurrentUserObj) { }
+        public clsZipFile GetDistinctValuation(out List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDistinctValuation(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpDelDistinctValuation(string UpdatingString, string ROWID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1981,10 +1729,11 @@ namespace BLL
         public Model.clsZipFile GetBrokerAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBrokerDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBrokerDetails(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDiectDPmaster(string DPMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDpDetails(Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDpDetails(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpLookupDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDpMaster(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInternalCode(string InternalCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateBrokerMaster(Model.Paramaters.DpMasterParam vDpMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateDpMaster(DpMasterParam vDpMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1993,9 +1742,8 @@ namespace BLL
     public class bllDuplicateID
     {
         public bllDuplicateID(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetBranch(string lcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDuplicateID(int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, int tnAngleselection, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDuplicateIDDosFile(int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, string tcSubstring, string p_xmlfile, string lctxtfilename, int tncopies, string lctelnofen, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDuplicateID(int tnAngleselection, int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDuplicateIDDosFile(int tnAngleselection, int lnEntireBranch, string lcBranchcode, int lnEntireFamily, string lcFamily, int tnDatasessionid, string tcDbfalias, string tcMainstring, string tcSubstring, string p_xmlfile, string lctxtfilename, int tncopies, string tcBackend, string lctelnofen, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllEarlyPayIn
@@ -2003,12 +1751,6 @@ namespace BLL
         public bllEarlyPayIn(Model.modUser CurrentUserObj) { }
         public List<clsZipFile> ExportEarlyPayin(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnActualpayin, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, System.DateTime tdPreviousexecutiondate, bool tlPrincipaltoearlypayin, string tcTransfercriteria, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, int tnEasiformat, int tnDailyscripmaster, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetNotionalfile(string filename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllEffLedgerBal
-    {
-        public bllEffLedgerBal(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile EffectiveLedgerBal(string ClientCode, int lnSegment, string Segment, System.DateTime TransDate, int lnExportclearbalance, int lnForthadddr, string tcOption, string tcMainstring, int tnEntirecompanies, ref string tcFileName, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllElearning
@@ -2031,13 +1773,6 @@ namespace BLL
         public bllEmailLogReg(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile dosEmailLogReg(Model.modSMSDetailReportparam vmodSMSDetailReportparam, ref string p_opType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getEmailregister(Model.modSMSDetailReportparam vmodSMSDetailReportparam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllEmployerMaster
-    {
-        public bllEmployerMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcEmpMast(Model.EmployerParam vGetProcEmpParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getEmployer(ref string[] RoleButtonArrey, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllExcWiseSetupParam
@@ -2065,9 +1800,10 @@ namespace BLL
     public class bllExchangeMaster
     {
         public bllExchangeMaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExchangeMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object GetEmployeeMaster(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetExchangeDetails(System.DateTime tdTransactiondate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object GetExchangeMaster(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetExchangeMasterDetail(Model.getExchangeMast vExchParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetEmpTargetMaster(Model.EmployeeTargetMaster vExchParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2109,7 +1845,6 @@ namespace BLL
         public bllFTDealerMasterExport(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ExportClientAsianFiles(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBTSTDetails(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDealerclmapping(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFTDealerMasters() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2122,7 +1857,8 @@ namespace BLL
     public class bllFTPrefrenceRiskTempMaster
     {
         public bllFTPrefrenceRiskTempMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile CheckConcateString(string ConcateString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile CheckConcateString(string ConcateString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetFTPrefrenceRiskTempMaster(out List<string> RoleButton, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFTPrefrenceRiskTempMaster(string tcOptionType, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetFTPrefrenceRiskTempMaster(ModFTPrefRiskTemplate vFTParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2130,13 +1866,7 @@ namespace BLL
     public class bllFamilyMaster
     {
         public bllFamilyMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetBlankFamilySegmentActivation() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getfamily(string tcMainString, int tnAngleSelection, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetFamilyDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string vFamilyCode, bool IsLoadCountry, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getfamilyMasterSearch(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetFamilyOtherDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetFamilySegmentActivation(string vFamilyCode, int p1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SetFamilyDetails(Model.FullFamilyMaster vFamilyParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllFinanceDematConfirmation
@@ -2198,8 +1928,7 @@ namespace BLL
         public bllForm10DBVerification(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetFirmChangeAmountHistory(string FirmNumber, string FinancialYear, string SecondFimrnumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmMaster(out Model.clsZipFile ScripExcep, string lcException) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string LASClientAutoMarkup(string FirmNumber, string FinancialYear, string SecondFimrnumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile VerifyDetails(Model.Form10DBVerificationRequestSC objVerificationReq, bool p1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile VerifyDetails(Model.Form10DBVerificationRequestSC objVerificationReq) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllGlobalCharges
@@ -2209,12 +1938,6 @@ namespace BLL
         public Model.clsZipFile getChargesUpdateGrid(string lcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetGlobalChargesDetails(System.Nullable<int> RecordNum, bool AllRecords, string lcClientCode, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetGlobalChargesUpdate(Model.getglobalcharges vGlobalParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllGraphicalRepresentation
-    {
-        public bllGraphicalRepresentation(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getFirmTurnplusbrok(int tnAngleselection, int tnEntireExchange, string tcExchangeCode, int tnEntireBookType, string tcBookTypeCode, int tnStartSettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, string tcFirmFilter, int tnEntireproduct, string tcProductfilter, int tnTurnonStrike, string tcOptionType, ref string tcXMLFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllGroupMenuRoleUser
@@ -2248,10 +1971,7 @@ namespace BLL
         public string AddHirerchyMaster(Model.ModHirerchyMaster param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetHierarchyDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string OptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetHirerchyDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetStateAccDetails(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, string tcOptionName, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetStateGstAccDet(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile HierarchyExcelDet(string tcSearchKey, string tcsubstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveStateGstAcc(Model.modStateGstAcc param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllHoldingStatement
@@ -2259,14 +1979,6 @@ namespace BLL
         public bllHoldingStatement(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DematTransactionReconciliation(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBeneficiaryfilter, string tcScripfilter, string tcDematfilter, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetHoldingStatementDetails(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBeneficiaryfilter, string tcScripfilter, int tnIncludenotionalentries, int tnAngleSelection, string tcClientfilter, int tnchkIncomplete, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllHolidayMaster
-    {
-        public bllHolidayMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetHoliday(int? RecordNum, bool AllRecords, string cALLEDfOR, string OptionName, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getHolidayDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SetHoliday(System.DateTime HoliDate, string HoliDesc, string HoliMarket, string UserAction, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllIBTLookup
@@ -2330,7 +2042,6 @@ namespace BLL
     {
         public bllImportHairCut(Model.modUser CurrentUserObj) { }
         public string CheckTradeRole(string strRoleName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Exportpaymentreverse(string tcPaymentfile, string tcDebitAc, string tcJvseriescode, string tcReceiptseriescode, System.DateTime tdTransactiondate, System.DateTime tdJvdate, string tcJvnarrationcode, string tcJvnarration1, string tcJvnarration2, string tcJvnarration3, string tcJvnarration4, System.DateTime tdRecdate, string tcRecNarrationcode, string tcRecnarration1, string tcRecnarration2, string tcRecnarration3, string tcRecnarration4) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Ftodinvar(string tcFilename, string tcOperation, double tnAddpercentage, int tnAddVarToCurrent) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getARBDLConversion(string tcFilename, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, string tcFiletoimport, System.DateTime tdPayoutDate, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public List<Model.clsZipFile> getArbitrageClients(int tnAngleSelection, System.DateTime tdCloseoutdate, string tcFohavingfilter, string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2344,7 +2055,6 @@ namespace BLL
         public Model.clsZipFile getImportEKYC(Model.getEKYCImport vgetEKYCImport, string tcModified, string tcCalledFrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetImportHairCut(string tcFilename, string tcExchange, DateTime tdTransactionDate, int tnImpTZScrip, string lcmainfilename, int tnApprovedScrip, int tnmutualver, int inapplytopledgescrips) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getImpotSpiceReversal(string tcFilename, string tcOptionType, string tcExchange, string tcOperation, string tcSegmentPer, long tnSpanShot, DateTime tdTransDt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetMasterDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMemberShipCode(string tcExchange, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getNSEPrnFile(string tcFilename, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string tcBooktype, string tcExchangeOperation, string tcFiletype, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, string tcCdslFiletoimport, string tcNsdlFiletoImport, ref Model.clsZipFile vFileDetail, System.DateTime tdPayoutdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getNSESqOffConversion(string tcFilename, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string tcBooktype, string tcExchangeOperation, int tnCreditcloseout, ref string tcFileimport, ref Model.clsZipFile vFileDetail, int tnIgnoreStt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2353,8 +2063,6 @@ namespace BLL
         public Model.clsZipFile getRCBDLConversion(string tcFilename, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, string tcFiletoimport, ref Model.clsZipFile vFileDetail, System.DateTime tdPayoutdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSeriesBankDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Omnenowderivativesbanned(string tcMarketfile, string tcBannedfile, string tcOperation, ref string tcBannedscrips, System.DateTime tdTransactiondate, ref string tcUnbannedscrips, bool tlOmnesysfile, string tcExchangecode, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile ReversePaymentdet(string tcPaymentfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile UpdateReversalPayReq(string tcPaymentreversal) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllImportMarginStatement
@@ -2386,13 +2094,6 @@ namespace BLL
         public Model.clsZipFile getOdinwebcontactlist(string tcfirmnumber, string tcContactfile, string tcBlankemailaddress, string tcBlankmobilenumber, DateTime tdDateofbirth, int tnEntiredate, DateTime tdStartdate, DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllInsertShareIOdetails
-    {
-        public bllInsertShareIOdetails(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getScripwisedetails(string ScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveInsertPhysical(System.Collections.Generic.List<Model.DistinctiveNumbrs> listDistinctiveDet, Model.modInsertShareIOdetailsparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllInsertStockTransfer
     {
         public bllInsertStockTransfer(Model.modUser CurrentUserObj) { }
@@ -2403,6 +2104,7 @@ namespace BLL
     public class bllInspOfBooks
     {
         public bllInspOfBooks(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getClientDetails(int tnRowHandle, string tcClientCode, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientDetails(System.DateTime FromDate, System.DateTime ToDate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2410,38 +2112,29 @@ namespace BLL
     {
         public bllInstitutionalsumm(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile Checkinstclient(string tcclientcode, string tcExch, string tcFamilyfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile ExContractPrint(System.Collections.Generic.List<Model.Institutionalsumm> _ListContract, System.DateTime tdTrandate, int tnInstrateupdate, string tcOutput, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcScripfilter, int tnPrintbouncedcontract, string tcClientfilter, int tnOnlyfailures, int tnSortorder, int tnNewFormat, int tnUseStrikeprice, string tcOptionname, ref string lcXmlFile, bool tblasttradedt, int tnNoofCopies, int tnGSTContract, string tcBuysellindicator, int tnEnableclearcorp, int tnentireproduct, int tnproductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExecuteProcFoRestoremarket(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcClientcode, string tcScripcode, string tcBuySell, int tninstitutionmarker, double tnStrikePrice, string tcOptiontype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExProcCashRestoremarket(string tcExchcode, string tcBooktype, string tcBooktypecode, int tnVallan, string tcClientcode, string tcScripcode, string tcBuySell, int tninstitutionlot, int tninstitutionmarker, int tnBlockdeal, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExProcCashTurnbrok(string tcExchcode, string tcBooktype, string tcBooktypecode, int tnVallan, System.DateTime tdTrandate, int tnOptionpremiumcheck, int tnIgnorecustodiantrad, int tnManualoverride, int tnOnlyInst, int tnOnlyFamily, string tcStartfamily, int tnOnlyClient, string tcStartClient, int tnOnlyScrip, string tcStartscrip, int tnInstitutionalmarket, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExProcDataUpdation(string tcfilename, string tcExchcode, string tcgroupcode, int tnvallan, System.DateTime tdSaudadate, string tcScripcode, string tcScripname, string tcBuysell, string tcSaudatype, string tcOperation, int tnProduct, int tnSubProduct, string tcOldClientid, int tnBlockdeal, int tnAllturnbrokY, System.Collections.Generic.List<Model.OrderTradeDet> mCashrestlist, bool tbCashsegment, int tnOldinstmrk, bool tbRunTurnoverBrokerage, bool tbTurnAutoreinitialize, string tcClearexchcode, string tcClearbooktypecode, string tcClearbooktype, int tnClearvallan) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExProcinstunmark(System.Collections.Generic.List<Model.Institutionalsumm> mTradeList) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.String ExProcTurnbrokrestoremktproc(string tcOption, string tcxmlfile, System.DateTime tdTrandate, int tnOptionpremiumcheck, int tnIgnorecustodiantrad, int tnManualoverride, int tnOnlyInst, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcTurnbrokrestoremktproc(string tcOption, string tcxmlfile, System.DateTime tdTrandate, int tnOptionpremiumcheck, int tnIgnorecustodiantrad, int tnManualoverride, int tnOnlyInst, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBatch() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBlockOmgeoCl(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, ref string tcBlockOmgeo, ref Model.clsZipFile vFileDetail, int tnBlockfile, int tnMenuUniqueID, string tcCashsettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBse6a7afile(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, string tcOddlotbooktypecode, int tnOddlotsettlement, string tcResponsefile, out string tcBSE6a7afile, out Model.clsZipFile vFileDetail, bool IsZoomCall, string[] tcZoomMenuDetails, string tcT1booktypecode, int tnT1Settlement, string tcOddlotT1booktypecode, int tnT1OddlotSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBulkbrokeragedet(string tcXmlfilename, double tnBrokerage, string tcBroktype, string tcOptionname, string tcBrokcode, System.DateTime tdTransactiondate, bool tlProductchange, int tnProductcode, bool tlCashSegment, bool tlClientcodechange, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public List<string> getCheckrole(string tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlist() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public int GetContractCancel(System.Collections.Generic.List<Model.Institutionalsumm> mcontractCancelled, int tnZoomMenuUniqueID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getCumuClienttraddet(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstmark, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Getcustmrkup(string tcClientfilter, System.DateTime tdTransactiondate, string tcCashclientfilter, string tcTrantype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Getdefaultdownload() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFilepath(string tcfinancialyear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmbehaviour() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<string> getGstvalues(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getinstfamily(string tcExchgroupvallan, System.DateTime tdTransactiondate, string tcFamily, string lcOption, string lcClientlistoption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInstitutionalsumm(string tcExchangecode, string tcBooktype, int tnSettlement, string tcClientfilter, System.DateTime tdTransactiondate, int tnPrintbouncecontract, int tnOnlyfailures, bool tlContbillcombile, string tcExchoperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, int tnstartcontractno, int tnendcontractno, int tnIgnoresubbrok, int tnIgnoreeconfirmation, int tnIgnorefamily, string tcSaudatype, string tcOptionname, int tnTurnoverautorein, int tnRunTurnbrokonrefresh, string tcBooktypecode, int tnManualoverride) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInstnetrate(string tcExchangecode, string tcBooktypecode, string tcNewClientCode, string tcScripCode, string tcBuySell, double tnMarket, int tnQuantity, System.DateTime tdtrandate, int tnProduct) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getLotbrok(string tcXmlfile, double tnBrokerageamount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetOmgeoBreak(string tcExchangecode, string tcBookType, string tcBooktypecode, int tnSettlement, System.DateTime TdTrandate, string tcFilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetOmgeolevelrecdetails(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getorderandtrade(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstMark, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getorderwisedet(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstitutionallot, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, out string tcXMLFileName, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProduct() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetSTClient(string tcCashsettlementfilter, string tcExCashsettlementfilter, string tcClientfilter, System.DateTime tdTransactiondate, string tcFileformat, int tnBatchno, string tcExportforprovider, string tcfilepathforFT, string tcfilepathforNSDL, string tcfilepathforNSEIT, bool tbCashsegment, System.Collections.Generic.List<Model.Institutionalsumm> mlist, ref int tnFTcount, ref int tnNSDLcount, ref int tnNSEITcount, ref Model.clsZipFile tcFTfilename, ref Model.clsZipFile tcNSDLfilename, ref Model.clsZipFile tcNSEITfilename, int tnSinglestp, int tnNewformat) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.String setLotbrok(string tcXmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.String UpdateBulkbrokerage(string tcXmlfilename, System.DateTime tdTransactiondate, bool tlProductchange, int tnProductcode, bool tlCashSegment, bool tlClientcodechange, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string setLotbrok(string tcXmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateBulkbrokerage(string tcXmlfilename, System.DateTime tdTransactiondate, bool tlProductchange, int tnProductcode, bool tlCashSegment, bool tlClientcodechange, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateOmgeoblock(System.Collections.Generic.List<Model.Institutionalsumm> mList, System.DateTime tdTransactionDate, int tnMenuUniqueID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdtCustMrksum(string tcFilename, string tcSaudaType, System.DateTime TdTrandate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2529,7 +2222,8 @@ namespace BLL
     public class bllInvestorGroupMaster
     {
         public bllInvestorGroupMaster(Model.modUser CurrentUserObj) { }
-        public clsZipFile getInvestorDosFile(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getInvestorDosFile(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetInvestorGroup(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetInvestorGroup(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetInvestorGroup(string InvestorGroupID, string InvestorGroupName, string Address, string City, int Pincode, string State, string Country, string Telephone, string Fax, string EmailID, string PanGir, string Mobile, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2543,46 +2237,27 @@ namespace BLL
         public Model.clsZipFile getJVSeries(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllJournalVoucher
-    {
-        public bllJournalVoucher(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile FillTotalParam() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string ReinitializeJournalVoucher(string VoucherType, string tnReInitilization) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllKRADetails
-    {
-        public bllKRADetails(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getKRALookup() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllLDClassLibrary
     {
         public bllLDClassLibrary(Model.modUser CurrentUserObj) { }
         public string CommonRolesDetails(System.Collections.Generic.List<string> RoleButton, string AddRole, string EditRole, ref string DeleteRole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile CommonRolesDetails(string AddRole, string EditRole, string DeleteRole, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string DeleteLayout(Model.LetterLayout layout) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DownloadFileBll(string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void DuplClientChqNo(string CashBank, string ChequeNo, string VoucherNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void DuplicateChequeNo(string CashBank, string ChequeNo, string VoucherNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile ExecuteGetLayout(string reportCode, string reportName, string cSoftwaretype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ExecuteGetLayoutLetter(string reportCode, string reportName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile FiletoClszip(string mZipFileLocation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAdvanceSelection() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getChartData(string vFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDepository(string Dpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetExchangeDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getExchfilename(string tcExchange, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, int tnSettlement, out string tcFileFormat) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmDetailsBll(out string p_Error, out string p_DllVersion, out string ReportURI, out string ChatURI, out string tcBrokerName, out string RegAdd1, out string RegAdd2, out string RegAdd3, out string CorrAdd1, out string CorrAdd2, out string CorrAdd3, out bool DuplexEnable, out bool MultiLogin, out int NetTCPPort) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getKycDoc(string ClientCode, string FileType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetLayoutStream(string reportCode, string reportName, string cSoftwaretype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetLayoutStreamLetter(string reportCode, string reportName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetNewVersionNo(string vApplicationName, string vVersionFolderName, string DevDllVer, string vCurrentVersionNo, out string vVersionZipName, out int vNoOfFilesInZip) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object getPrintingChargesMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getprintingchrgdet(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcCgstchargecode, string tcSgstchargecode, string tcIgstchargecode, string tcUgstchargecode, string tcExchangecode, string tcBooktypecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<string> GetRolesDetails(string AddRole, string EditRole, string DeleteRole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Threading.Tasks.Task<System.Collections.Generic.List<string>> GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public byte[] getSampleFiles(string cFileType, string cInternalFileFormat) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getstockexhcangecode(string tcOperationtype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object getSubFinClientlisttable(System.DateTime tdStartDate, System.DateTime tdEndDate, string tcClientCode, string tcClientcodefilter, System.Collections.Generic.List<Model.getSubFinClientlisttable> lstCliImp, string PreFinancialYear, string tcProductfilter, int tnVirtualLedger, int tnPrintonlybounced, int tnPrintonlyFailures, System.DateTime tdTransactiondate, int tnIgnoreeconfirm, string lcDownloadDir) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2594,7 +2269,6 @@ namespace BLL
         public void OptionHistoryBase(string vMenuName, string vState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveDefSetting(Model.LayoutSC mParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveLaoyout(string path) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public byte[] SaveLaoyoutGrid(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveMailBody(string MailBody, string reportCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Sebiblocknewpurchase(string tcFirmfilter, string lcXmlFileName, string OptionName, int tnIgnoreprovider, System.DateTime tdFinancedate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateLayout(string path) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2652,6 +2326,8 @@ namespace BLL
     {
         public bllMarketRate(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getMarketRate(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnAngleselection, string tcScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile RefreshMisMarketRateSc(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveMarketRate(System.Collections.Generic.List<Model.NBFCValData> lstMisMarketRateData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllMastDetSynchronization
@@ -2665,7 +2341,7 @@ namespace BLL
     {
         public bllMasterCreation(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientCount(System.Nullable<int> CurrentRecord, bool AllRecords, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllMasterFileTransmission
@@ -2699,6 +2375,7 @@ namespace BLL
         public bllMilesSoftwareExport(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientListTable(int _Angleselection, string _Ordercriteria, string _MainString, string _tcFirmFilter, int tnOnlynbfc) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPortfolioexport(System.DateTime tdStartDate, System.DateTime tdEndDate, string tcClientFilter, string tcSegment, int tnAngleSelection, bool ShowDataGrid, int tnEntireProduct, string tcProduct, int tnTerminalExport, ref Model.clsZipFile _FileExport, int tnOnlynbfc, int tnEntirebranch, string tcBranchfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getPortfolioexport(out Model.clsZipFile _FileExport, System.DateTime tdStartDate, System.DateTime tdEndDate, string tcClientFilter, string tcSegment, int tnAngleSelection, bool ShowDataGrid, int tnEntireProduct, string tcProduct, int tnTerminalExport, int tnOnlynbfc, int tnEntirebranch, string tcBranchfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPortfolioProduct() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2715,14 +2392,6 @@ namespace BLL
         public Model.clsZipFile getMutualTrades(string tcFirmnumber, System.Collections.Generic.List<Model.getSettlementMaster> _objSelectionDetail, System.DateTime ldTransactiondate, string tcImportFile, string tcRedmptionFile, int lnProvisiontrade, int lnallotmenttrade) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllNBFCPoaClientSlipBMast
-    {
-        public bllNBFCPoaClientSlipBMast(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcNbfcpoaSlipMast(getNBFCpoaslipParam vGetProcsNbfcpoaParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getNBFCPoaClientSlipBookMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllNBFCValuation
     {
         public bllNBFCValuation(Model.modUser CurrentUserObj) { }
@@ -2730,15 +2399,11 @@ namespace BLL
         public clsZipFile getProductMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getSEBIMTFDetails(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSecExchangecode, string tcSecBooktypecode, int tnSecSettlement, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecBuyExchangecode, string tcSecBuyBooktypecode, int tnSecBuySettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSebiMtfSqrOff(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, System.DateTime tdLedgerdate, int tnOnlyproductcr, string OptionName, int tnMtfvalfactor, double tnManualvalfactor, System.DateTime tdPreviousDt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getSEBQtrlySummary(int tnConsiderassettle, int tnIgnoreinstitution, int tnIgnoreSubbroker, int tnIgnoreclientwithzero) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStrikePriceDtls(string tcExchangeCode, string tcBookType, int tnSettlement, string tcCompCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile MarketRateFile(System.Collections.Generic.List<Model.NBFCValData> lstMisMarketRateData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string NBFCFile(string XmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NonEligibleScrips(out string tcOutputfile, out Model.clsZipFile vFileDetail, int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, string tcExchangeOperation, int tnOdinfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile NonEligibleScrips(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, string tcExchangeOperation, ref string tcOutputfile, int tnOdinfile, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile RefreshMisMarketRate(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile RefreshNBFCVal(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string RefreshStrikePrice(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, ref string[] RoleButtonArrey, bool tlOptionsatprevclose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveStrikePrice(System.DateTime tdTransactiondate, string tXmlFilename, double tnBonusmultiplier, double tnReductionvalue, string tcExchangeOperation, double tnHavalarate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile setSebiMtfSqrOff(string tcFileName, string tcExchangecode, string tcBooktypecode, string tcExchangeOperation, string tcBooktype, string tcProducttype, System.DateTime tdTransactiondate, int tnSettlement, int tnProductcode, string tcSqExchangecode, string tcSqExchangeOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2762,21 +2427,10 @@ namespace BLL
         public string showDD(string tcAccounttype, string tcCashbankcode, string tcSeriescode, int tnVoucherno, ref string chequeno, ref double cashamount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllNEATreaminal
-    {
-        public bllNEATreaminal(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcNeatMast(NEATerminalParam vGetProcNeatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getNEATeminalreg(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllNSEBooktypetransfer
     {
         public bllNSEBooktypetransfer(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile BseAuctionFileTransfer(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcAuctionfile, System.DateTime tdTransactiondate, string tcBooktype, string tcExchangeOperation, int tnCreditcloseout, int tnSelfAuction, int tnAutobreakup, int tnChargeServicetax, int tnAspermarkup, int tnAddDollar, ref System.DateTime opdate, ref string tcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile BseNseScripcreation(string tcBSEFilename, string tcNSEfilename, string OptionName, DateTime dtTransDate, string tcBseNsecombinefile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetAutoStrikemodification(System.DateTime tdTransactiondate, string tcExistingpositionfile, string tcAdjustedpositionfile, string tcSymbol, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcParentbroker) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetObreTroLienDetails(string tcFilename, string OptionName, System.DateTime dtTrans, string tcpledgeedpid, string tcpledgeedpcode, int lnclearingtype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile NseAuctionFileTransfer(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcAuctionfile, string tcReportfile, System.DateTime tdTransactiondate, string tcBooktype, string tcExchangeOperation, int tnCreditcloseout, double tnPenaltyamount, int tnCsvfile, int tnFtpfileselection, double tnSttcharges, ref string tcFileName, ref System.DateTime opdate, int tnAddDollar, string tcFobgfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string TransferNSEbooktype(string tcFilename, string tcExch, string tcExchOperation, int tnCorporateaction, string OptionName, string tcBooktype, DateTime dtTrans, ref List<Model.BookTypeTransfer> lstBSEScripDet, string tcSegment) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2795,20 +2449,14 @@ namespace BLL
         public Model.clsZipFile GetFirmNumber() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllNoDeliveryMarking
-    {
-        public bllNoDeliveryMarking(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile NoDelGridData(string ExchBookTypeSettle, int tnAngleSelection, string tcOptionName, System.DateTime vTransactionDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile UpdateDelMark(string NoDelivery, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllNormalBrokerage
     {
         public bllNormalBrokerage(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetDosNormalBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosNormalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetNormalBrokerageBrowse(int tnAngelSelection, string tcMainstring, string tcSubstring, string tcOptionType, string tcCalledFor, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetNormalBrokerageUpdate(Model.NormalBrokerageParam vNormalBrokerageParam, string UserAction, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetNormalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetNormalBrokerageBrowse(int tnAngelSelection, string tcMainstring, string tcSubstring, string tcOptionType, string tcCalledFor, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetNormalBrokerageUpdate(Model.NormalBrokerageParam vNormalBrokerageParam, string UserAction, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetNormalBrokerageView(out int vCount, out double vMaxBrok, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNormalInterDepository
@@ -2819,21 +2467,13 @@ namespace BLL
         public clsZipFile getNotionalTransferDosFile(string tcDepository, string tcAddress, string tcDpId, string tcFileName, string tcExchange, string tcBookType, int tnSettlement, string tcCMBPID, System.DateTime tdExecutionDate, string tcOutputFileName, int tnNoOfCopies, int tnExtraBlankLine, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllNotesPrefixMaster
-    {
-        public bllNotesPrefixMaster(Model.modUser CurrentUserObj) { }
-        public string getNotesDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetNotesPrefix(int? RecordNum, bool AllRecords, string tcOptionType, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetSettlementDetails(string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SetNotesPrefix(string exchange, string booktype, string groupcode, int settlement, string billprefix, string contprefix, string deliprefix, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllNotionalProfitLossDer
     {
         public bllNotionalProfitLossDer(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientList(int _Angleselection, string _Ordercriteria, string _Cashstring, string _Fostring, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, int tnPrintbouncedContract, int tnOnlyFailure, int tnMergedContract, System.DateTime tdTransDate, ref string tcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCollateralStatement(int tnAngleselection, string tcClientfilter, string tcStartclientname, string tcEndclientname, System.DateTime tdStartTransactiondate, System.DateTime tdEndTransactiondate, string tcStatus, string tcExchangecode, string tcStartclientcode, string tcEndclientcode, string tcFileName, int tnNoOfCopies, int tnPageSkip, string tcReportselect) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCompanyList(int _Angleselection, string _Substring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCompanyList(int tnAngleselection, string tcMainstring, string tcSubstring, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetConfirmReportNameBll(Model.NotionalPrfLossFilterCriteria objNotionalProfitLoss) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getContConfPDFClientList(int _Angleselection, string _Ordercriteria, string _Cashstring, string _Fostring, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter, int tnPrintbouncedContract, int tnOnlyFailure, int tnMergedContract, System.DateTime tdTransDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDematClientList(int _Angleselection, string _Ordercriteria, string _Mainstring, string _Substring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2867,14 +2507,10 @@ namespace BLL
     public class bllOffsetDrCr
     {
         public bllOffsetDrCr(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ClientDatatable(string ctxtOffsetac, string SubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile ExchangeMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.clsZipFile> ExecYearSpanreverse(Model.OffDeCrExeParm vGetOffDeCrExeParm, System.Collections.Generic.List<Model.getSettlementMaster> _lstSettel, out System.Collections.Generic.List<string> lstError) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.clsZipFile> ExecYearSpanreverse(out System.Collections.Generic.List<string> lstError, Model.OffDeCrExeParm vGetOffDeCrExeParm, System.Collections.Generic.List<Model.getSettlementMaster> _lstSettel) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOffsetDrCrDetails(string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile NilBrokerage(string NilBrokerage1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Offsetdrcrexepr(System.Collections.Generic.List<Model.OffDeCrExeParm> vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SebiMtfOffsetdrcr(Model.OffDeCrExeParm vGetOffDeCrExeParm, ref Model.clsZipFile tcOutputfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SPBulkVouchDel(string tcStarVou, string tcEndVou, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.OffDeCrExeParm> Offsetdrcrexepr(System.Collections.Generic.List<Model.OffDeCrExeParm> vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SebiMtfOffsetdrcr(out Model.clsZipFile tcOutputfile, Model.OffDeCrExeParm vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllOnlineOfflineBrokerageSave
@@ -2901,10 +2537,7 @@ namespace BLL
     public class bllOpeningStock
     {
         public bllOpeningStock(Model.modUser CurrentUserObj) { }
-        public string CheckRoleOpeningBooks(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOpeningStockdetails(Model.modOpeningStockparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string savePortfolio(System.Collections.Generic.List<Model.modOpeningStock> listdeleteditems, System.Collections.Generic.List<Model.modOpeningStock> listscrip, Model.modOpeningStockparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SearchCashCompanyMaster(string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllOperaoterwiseProfileSetting
@@ -2927,7 +2560,10 @@ namespace BLL
     {
         public bllOptionWriterBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getBSETranBasicDtlsBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosOptionWriterBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetOptionWriterBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetOptionWriterBrokerageUpdate(Model.OptionWriterBrokerageParam vOptionWriterBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetOptionWriterBrokerageView(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllOrderAssistCharges
@@ -2968,7 +2604,6 @@ namespace BLL
     {
         public bllPOAPayin(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getcompaylist(int tnAngleselection, System.DateTime tdTransaction, string tcMainstring, string tcSubstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDospoatomarketinstruction(string tcFilename, System.DateTime tdPoadate, string tcDpid, string tcTransfercritieria, System.DateTime tdExecutiondate, string CheqSeries, int tnFileType, int tncopies, string tcfilename1, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile poaExport(int tnDatasessionid, string tcCertificateSubject, string tcDpid, long tnChequeno, int tnLasclients, string tcBackend, int tnHoldingbalance, string tcPoaFile, System.DateTime tdExecutiondate, int tnSpicePoa, string tcFilepath, int tnMultidp, int tnDirectexport, int tnNsdledpm, int tnSettlementPocket, string tcTransferto, string tcDepository, int tnPrefixformat, int tnReasoncode, string tcReasondesc, int tnPhysicaltransfer, string tcPoadpid, string tcPoadpcode, string tcPrefix, int tnBatchnumber, int tnOfferforbuy, int tnDireExpLDDp, System.DateTime tdPoadate, string tcOption, out string WarningMsg, int tnEasiformat, int tnNonpoastocks, int tnTransnetformat, int tnEdisnsdlearlypayin, int tnDirectAPI, int tnMarketHoursPayin, out Model.clsZipFile loGrid, string tcExchangeOperation, string tcDdpiPoaid, string tcDdpiPoacode, int tnUccCompulsory) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile POAPayinDetails(System.DateTime TranDate, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile poatomarketinstruction(int tnDatasessionid, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, System.DateTime tdPoadate, string tcDpid, int tnProductpickup, string tcDepository, string tcTransfercritieria, string tcBackend, System.DateTime tdExecutiondate, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorenbfcfirm, string tcNbfcFirmnumber, int tnOnlylasclient, int tnSpicepoa, int tnCheckholding, int multiDP, string tcResponseFile, int tnPoainNbfc, string tcSecuritiesFirmnumber, string OptionName, int tnOfferforbuy, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, string tcOperation, int tnIgnoreSpanclient, System.DateTime tdTransactiondate, string tcScripfilter, string tcPoadpid, string tcPoadpcode, int tnOnlyFinance, System.DateTime tdFinancedate, int tnUseallPoaid, string tcEarlyPayinsettlement, int tnNonpoastocks, int tnUsedeemedpayin, int tnUseonlyunpledge, int tnChecksegment, int tnMarketHoursPayin, int tnOtprejectedrecords, System.DateTime tdOtpdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2978,9 +2613,12 @@ namespace BLL
     public class bllPOAtoBen
     {
         public bllPOAtoBen(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getDospoatobeninstruction(string tcdwFilename, System.DateTime tdPoadate, string tcDpid, string tcDepository, System.DateTime tdExecutiondate, string tcBendpcode, int tnFileType, int tncopies, string tcfilename, int tnExtraLine, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Poabenformula(int tnDatasessionid, int tnAngleselection, System.DateTime tdTransactiondate, System.DateTime tdEffectivedate, System.DateTime tdFinupto, int tnIgnoreamount, string tcDematsettlementfilter, string tcBackend, short tnDisplayledgerbalances, short tnClearbalance, short tnIgnorefirmnumber, string tcFirmfilter, short tnIncludefobal, string tcBranchFilter, string tcDematdetails, int tnIncludemargin, string tcCashsettlementfilter, double tnHaircut, double tnIgnorevalfactor, string tcXmlFile, System.DateTime tdPoadate, int tnTransfermodeclearance, System.DateTime tdSpandate, int tnIgnoreSebimtf) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string setPoastkupdate(string tcPoaxmlfile, System.DateTime tdPoadate, string tcPledgeeDpcode, string tcPledgeeDpid, string tcMarginreqfile, string tcMachineIP, string tcEntryDoneAt, System.DateTime tdExecutiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDospoatobeninstruction(out string p_OutputType, string tcdwFilename, System.DateTime tdPoadate, string tcDpid, string tcDepository, System.DateTime tdExecutiondate, string tcBendpcode, int tnFileType, int tncopies, string tcfilename, int tnExtraLine) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile poatobendetails(out string NextTrdDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Poatobenexport(out string WarningMsg, string tcCertificateSubject, string tcDpid, string tcDepository, string tcPoadepository, string tcPoaXmlfile, System.DateTime tdExecutiondate, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, string tcExchangeOperation, int tnSpicePoa, long tnChequeno, string tcPoadpid, int tnDirectexport, int tnNsdledpm, string tcDpcode, int tnSettlementPocket, string tcLastExportedFile, string tcReasoncode, string tcReasondesc, int tnPhysicaltransfer, int tnPrefixformat, string tcPrefix, string tcPoadpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile poatobeninstruction(out string XmlFileName, int tnDatasessionid, System.DateTime tdPoadate, string tcDpid, int tnProductpickup, string tcDepository, string tcTransfercritieria, string tcBackend, System.DateTime tdExecutiondate, int tnBenapprovedscrips, int tnIlliquidscrips, string tcBendpid, string tcBendpcode, System.DateTime tdMarketdate, System.DateTime tdIlldate, string tcExchangecode, string tcBooktypecode, int tnSebimtfapprovedscrips, int tnOnlySebimtfclients, int tnOnlyApprovedScrips, int tnAngleselection, string ImportfileName, string tcCashsettlementfilter, string tcPhysicalsettlementfilter, string tcDematsettlementfilter, int tnPeakshortage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile poatobenmarginshortfall(string tcPoaxmlfile, System.DateTime tdPoadate, int tnSpanshortfall, int tnpeakshortage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile poatobenSms(string tcPoabenXmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPaymentDetail
@@ -2998,25 +2636,23 @@ namespace BLL
     public class bllPaymentDetermination
     {
         public bllPaymentDetermination(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getBranchCodes() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBranchCodes() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetExceptionalDealerBranch(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetExceptionalDealerBranch(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetPaymentDetermination(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetPaymentDetermination(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getPaymentDosFile(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getPaymentDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getPaymentSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getPaymentSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetExceptionalDealerBranch(string FromBranch, string ToBranch, DateTime ValidityDate, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetPaymentDetermiantion(string BranchHOCode, string BankCode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SetPaymentDetermination(string BranchHOCode, string BankCode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPaymentDeterminationReport
     {
         public bllPaymentDeterminationReport(Model.modUser CurrentUserObj) { }
         public string GetDate(System.DateTime tdTransactiondate, ref string mResult, ref string FOPayindate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> lotrfBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getPayDetLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> listBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.DefaultBankDetails> getRTGSLastCheqNo() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string PaymentDeterminationDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string Paytoreleasenormal(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnLoginfirm, string tcSeries, int tnClitypeusd, int tnProdtypeusd, int tnBdrcodeusd, int tnClicatusd, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdCommoditydate, string tcComFirmnumber, double tnSchemeper, int tnDelayedpaycharges, int tnDpcharges, System.DateTime tdDpstartdate, System.DateTime tdDpenddate, double tnBentopoolcharge, double tnIntercharge, double tnOffmarket, System.DateTime tdMarketdate, int tnInpercentage, int tnBothside, int tnPerscriponlyonce, string tcDematfilter, int tnIgnoremaxlogic, int tnRtgsgeneratechequeno, string tcRtgsseries, int tnExcludepoa, System.Collections.Generic.List<Model.DefaultBankDetails> loDefBank, System.Collections.Generic.List<Model.DefaultBankDetails> loTrsBank, string CsvFileName, int tnOnlyIntraday, int tnSpanchargecode, int tnFuturereceipt, int tnExcludeSuspendedscrip, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, int tnTransfermodeclearance, int tnIgnoreAdhoc, int tnIgnorecusaaccount, int tnage, int tnIgnoreNriclient, int tnIgnorePOAValuation, int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreCashVarmargin, int tnIgnoreFundedstocks, int tnExcludeSebimtfledgerbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile Paytoreleasesave(string tcPayxmlfile, string tcExchangecode, System.DateTime tdVoucherdate, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, int tnRtgsgeneratechequeno, int tnUseCommonsequence, int tnPurpose, bool lbFiltered) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPaymentReqImport
@@ -3028,20 +2664,13 @@ namespace BLL
     public class bllPaymentRequest
     {
         public bllPaymentRequest(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile LD_Britevan_PaymentReq(string tcClientCode, int tnIntraday, int IncludeMarginAc, out System.Collections.Generic.List<double> tnLastReqAmtToken) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile LD_Britevan_PaymentReqClientlist(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile LD_MELVATORPayProcessDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile LD_Payrequest(string tcFirmselection, string tcFinancialyear, string tcCodeSelection, string tcPaycategory, string tcProducts, string tcBranch, int tnBranch, string tcNBFC, int tnIntraday, int tnIncludeMargin, int tnIgnoreSubBroker, out string p_Error, out string p_Date) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile LD_Payrequest(string tcFirmselection, string tcFinancialyear, string tcCodeSelection, string tcPaycategory, string tcProducts, string tcBranch, int tnBranch, string tcNBFC, int tnIntraday, int tnIncludeMargin, int tnIgnoreSubBroker, ref string p_Error, ref string p_Date) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile PaymentRequest_Britevan(out System.Collections.Generic.List<double> tnLastReqAmtToken, string tcClientCode, int tnIntraday, int IncludeMarginAc) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile PaymentRequest_Britevan_ClientList(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile PayReqLoad() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string Payupdate(string lcuploadFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string setPaymentRequestModi(string lcuploadFileName, int ProductCode, string tcEntryDoneAt, string OptionCalled) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllPledgeCharges
-    {
-        public bllPledgeCharges(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcPldgeeCharges(Model.WriteOffExProcParam vGetWriteOffExProcExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getPledgeChargesDetail(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPledgeeMaster
@@ -3050,14 +2679,6 @@ namespace BLL
         public string GetPledgeeDetails(Model.SCGetPledgeeMaster vPledgeeParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPledgeeDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPledgeeMaster(System.Nullable<int> RecordNum, bool AllRecords, string tcCalledFor, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllPoacategory
-    {
-        public bllPoacategory(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcPoacatMast(Model.PoacategoryParam vGetProcPoacatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getContentBranchFamily(int? vRecordnumber, bool AllRecords, bool Combo, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getPoacategory(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPoolDetails
@@ -3103,7 +2724,6 @@ namespace BLL
     {
         public bllPostingAccountDetails(Model.modUser CurrentUserObj) { }
         public string GetPostAccountDtlUpdate(Model.PostingAccountDetailSC vPostingAccountDetailSC, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetPostingAccount(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcChargeCode, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPostingAccountDetail(string tcCallModule, out string vCBDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3132,9 +2752,6 @@ namespace BLL
     public class bllPrePrintedChqSetupWin
     {
         public bllPrePrintedChqSetupWin(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile BranchOptProfileUpdate(Model.BranchOperatorProfileParam vBranchOperatorProfileParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBranchOptProfile(string tcOperator, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.getFirmTurnplusbrok> getBrOprProfileBasicDtls() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCBCodeWin() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeSetupWin(string tcBankCode, string tcBranchCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveChequeSetupWin(PrePrintedChqWinSC lst, System.Collections.Generic.List<PrePrintedChqWinSC> lstBank, System.Collections.Generic.List<PrePrintedChqWinSC> lstBranch, bool ChkGlobalSetting) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3164,13 +2781,6 @@ namespace BLL
         public string SetProductMaster(Model.GetProductMaster vProductParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllProspClientMast
-    {
-        public bllProspClientMast(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcProsClientMast(Model.ProspClientMastParam vGetProcPrClientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getProspClientDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllQueryFIIConfDetails
     {
         public bllQueryFIIConfDetails(Model.modUser CurrentUserObj) { }
@@ -3184,21 +2794,11 @@ namespace BLL
     {
         public bllRTGSBankMaster(Model.modUser CurrentUserObj) { }
         public clsZipFile getBankSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getRTGSBankDosFile(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getRTGSBankDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetRTGSBankMaster(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetRTGSBankMaster(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetRTGSBankMaster(string RTGSBankName, string IFSCCode, string Branch, string City, string State, string RTGSBankAddress, string MICRcode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllRakshakAct
-    {
-        public bllRakshakAct(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getFirmDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveRakshakDetails(System.Collections.Generic.List<Model.RakshakActSC> lstRakshak) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllRcptEntMvmt
-    {
-        public bllRcptEntMvmt(Model.modUser CurrentUserObj) { }
     }
 
     public class bllReceiptRequest
@@ -3206,7 +2806,11 @@ namespace BLL
         public bllReceiptRequest(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ChangeDeliveryStatus(string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBankAccount(string ClientCode, out string ClientName, out string PanNo, out string Branchcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientReceiptRequestDetails(string ClientCode, int token) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getImage(string ClientCode, int token) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetReceiptRequest(System.DateTime fromdate, System.DateTime todate, string tcReceiptstatus, string OptionType, string NoofRec, string tcMainString, string ExcelFileName, int tnEntirerefno, string tcReferencenumber, int nUniqAspID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetReceiptRequestInitialData(System.DateTime From, System.DateTime To, string tcReceiptstatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public int SetReceiptRequest(string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllReciptExsiting
@@ -3232,8 +2836,8 @@ namespace BLL
     {
         public bllRegionalMaster(Model.modUser CurrentUserObj) { }
         public string ExProcRegionalMast(Model.RegionalMasterParam vGetProcRegionalParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getRegionalDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getZonalCode(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getRegionalDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getZonalCode(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllRelRiskFact
@@ -3257,7 +2861,7 @@ namespace BLL
     public class bllRenbevexFrontendpref
     {
         public bllRenbevexFrontendpref(Model.modUser CurrentUserObj) { }
-        public clsZipFile getExchRule(int tnctclsoftware, string lcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getExchRule(int tnctclsoftware, string lcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetExportedClforFrontendPref(int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireFamily, string tcFamilyfilter, int tnEntiredealer, string tcDealerfilter, int tnEntireteam, string tcTeamfilter, int tnEntireintroducer, string tcIntrofilter, int tnEntireRelationship, string tcRelationfilter, int tnEntiresubfamily, string tcSubfamilyfilter, int tnSoftwareprovider, string tcComFirmnumber, string tcPeriodicityfilter, string tcVersionControl, int tnTemplateselection) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getrelifrontendprf(string tcPeriodicity, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, int tnEntirebranch, string tcBranchfilter, int tnEntireFamily, string tcFamilyfilter, int tnEntiredealer, string tcDealerfilter, int tnEntireteam, string tcTeamfilter, int tnEntireintroducer, string tcIntrofilter, int tnEntireRelationship, string tcRelationfilter, int tnEntiresubfamily, string tcSubfamilyfilter, int tnSoftwareprovider, int tnTemplateselection) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateFrontendpre(string tcFilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3275,13 +2879,13 @@ namespace BLL
     {
         public bllResetSession(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDetail(string tcChargeCode, double lnRecNo, string tcCalledFor, out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string saveResetSession(string tcOperator) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllRiskProfileMaster
     {
         public bllRiskProfileMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetRiskProfile(int? RecordNum, bool AllRecords, string tcCalledFor, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getRiskProfileDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetRiskProfile(int RiskProfileCode, double BHairCutlevel1, double BHairCutlevel2, double BHairCutlevel3, double AHairCutlevel1, double AHairCutlevel2, double AHairCutlevel3, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -3302,13 +2906,6 @@ namespace BLL
         public Model.clsZipFile getSMSDetails(Model.modSMSDetailReportparam vmodSMSDetailReportparam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllSMSuseddefinedmesseage
-    {
-        public bllSMSuseddefinedmesseage(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getSMSUseddefinedmessage(string OptionTyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SMSuseddefinedSave(string SaveFileName, string OptTyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllSTTAnnexurePrintOut
     {
         public bllSTTAnnexurePrintOut(Model.modUser CurrentUserObj) { }
@@ -3324,14 +2921,6 @@ namespace BLL
         public Model.clsZipFile GetScanUploadMasters(int tnAngleSelection, string tcMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllScripChargesException
-    {
-        public bllScripChargesException(Model.modUser CurrentUserObj) { }
-        public string GetScripChgsException(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcExchCode, string lcScripCode, System.DateTime ldStart_date, string tcOptionType, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetScripChgsExceptionUpdate(Model.ScripChgsExceptionParam vScripChgsExceptionParam, string UserAction, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SearchScripChgsException(string lcSearchstring, string lcSubString, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllScripSpecificValuation
     {
         public bllScripSpecificValuation(Model.modUser CurrentUserObj) { }
@@ -3340,26 +2929,12 @@ namespace BLL
         public string Saveclientscripval(System.Collections.Generic.List<Model.ScripValuationGrid> listScrip) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllScripWiseDematDetails
-    {
-        public bllScripWiseDematDetails(Model.modUser CurrentUserObj) { }
-        public string CheckRole(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string CheckSettlement(Model.getSettlementMaster SelectedBseEXchItem) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSharesDematDetails(Model.ScripWiseDematDetailsparam param, int tnAngleSelction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string InsertScripData(string p0, string fileName, string tcExchange, string tcSettlement, System.DateTime tdTransactionDate, int tnUniqueMenuID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllScripWiseMarkupDelivery
     {
         public bllScripWiseMarkupDelivery(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientlisttable(string tcCashstring, string tcFostring, int tnclientcodeAngle, int tnScripCodeAngle, string tcStartclientcode, string tcEndclientcode, string tcStartclientname, string tcEndclientname, string tcClientfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getNoDeliveryInformation(string SettlementFilter, string OptionName, string FilterString, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetXMLFileName(string FileName, string RateOfAmount, string FilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllScsigstexport
-    {
-        public bllScsigstexport(Model.modUser CurrentUserObj) { }
     }
 
     public class bllSearchData
@@ -3372,12 +2947,6 @@ namespace BLL
     {
         public bllSearchDetails(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile CashBankPay(string vFilter, string vBranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllSecondHolder
-    {
-        public bllSecondHolder(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getsecondholder(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSegmentClosure
@@ -3426,16 +2995,7 @@ namespace BLL
         public string LD_SetJob(string tcJobName, string tcJobUrl, string tcStartDate, string tcHour, string tcMinuts, string tcUserid, string tcUserpass, string tcDatastring, string Freq) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile LD_TradingStatistics(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, string tcBackend, string tcSegment, string tcMainstring, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string tcColCaption, string tcOperationType, string tcFilePath, int tnAcrosssegment, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Malphodo(int tnDatasessionid, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, string tcDbfalias, int tnAngleselection, double tnAmount, string tcBackend, int tnIgnorefirmnumber, string tcMainstring, string tcSubstring, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnTotaldays7, int tnTotaldays8, int tnTotaldays9, int tnTotaldays10, int tnTotaldays11, int tnTotaldays12, System.DateTime tdMarketDate, System.DateTime tdPoadate, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, int tnAgeingasperLD, string tcOption, string tcBranchcode, string tcProductcode, string tcSegment, string lcXmlFileName, string tcFirmfilter, ref string p_Error, int tnIncludepreviousyear, ref Model.clsZipFile ExportFile, int tnIgnorebounced, int tnSebiAgeing, int tnExcludeInstitution, int tnonlyReconciledentries, int tnTerminalcodejoin, ref Model.clsZipFile GridData, ref string tcCashpayindate, ref string tcFopayindate, int tnIncludesetupaccount, int tnAgeingonTransactiondate, ref string tcSebiageingdate, string tcBeneficiarydpid, string tcBeneficiarydpcode, ref string tcSebiageingdateMalphodo, ref string tcCashpayindateMalphodo, ref string tcFopayindateMalphodo, ref string tcMalphodoExpFile, string tcColumnHeader, string tcClientcode, int tnTplus2days, int tnCreatedate, int tnDefSqOff) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Manualposition(string tcDatacriteria, string tcFirmfilter, System.DateTime tdPoadate, string tcFirstexfile, string tcSecondexfile, string tcExportdatafor, int tnIgnoresales, int tnVarmargin, double tnCreditforsalehaircut, string tcVersioncontrol, int tnDeducttodayqty, int tnStocklogic, int tnCfshaircut, int tnIpaddress, int tnLoginFirm, int tnSoftwareprovider, int tnActiveclients, int tnNricfs, int tnNriclearstocks, int tnIgnorePoabenefitflag, int tnIgnoreprovider, int tnPersonalhaircut, int tnIncludemarginstock, int tnIgnoreSebimtfmarginstock, int tnClearstocksfornonpoa, int tnAboveage, string tcExchangecode, string tcBooktypecode, string tcExchangeoperation, int tnDealermaster, int tnDealerfrontcode, int tnIgnoreofferforbuy, ref Model.clsZipFile toGridVal, int tnIgnoreSebimtf) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllSetelmentMaster
-    {
-        public bllSetelmentMaster(Model.modUser CurrentUserObj) { }
-        public clsZipFile ExProcSettleMast(Model.SettelmentParam vGetProcSettleParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getClearingExchdet(string tcExchange, string tcBooktypecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getDosReportSettelmentMaster(string tcExchange, string tcBooktype, int tnFileType, int tncopies, string tcfilename, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getSettelmentMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Manualposition(string tcDatacriteria, string tcFirmfilter, System.DateTime tdPoadate, string tcFirstexfile, string tcSecondexfile, string tcExportdatafor, int tnIgnoresales, int tnVarmargin, double tnCreditforsalehaircut, string tcVersioncontrol, int tnDeducttodayqty, int tnStocklogic, int tnCfshaircut, int tnIpaddress, int tnLoginFirm, int tnSoftwareprovider, int tnActiveclients, int tnNricfs, int tnNriclearstocks, int tnIgnorePoabenefitflag, int tnIgnoreprovider, int tnPersonalhaircut, int tnIncludemarginstock, int tnIgnoreSebimtfmarginstock, int tnClearstocksfornonpoa, int tnAboveage, string tcExchangecode, string tcBooktypecode, string tcExchangeoperation, int tnDealermaster, int tnDealerfrontcode, int tnIgnoreofferforbuy, out Model.clsZipFile toGridVal, int tnIgnoreSebimtf) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSettelmentClose
@@ -3481,6 +3041,7 @@ namespace BLL
     {
         public bllShortageAllocation(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ExportIntMktShort(string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getInterMktShort(out System.Collections.Generic.List<string> RoleButton, string SettlementFilter, string Exchange, string BookType, int Settlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInterMktShort(string SettlementFilter, string Exchange, string BookType, int Settlement, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInternalCode(string InternalCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetShortageXMLFile(string FileName, string FilePath, string FilterCriteria, string tcInternalcode, System.DateTime tdPayoutdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3491,9 +3052,7 @@ namespace BLL
     {
         public bllShortageDelivery(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getExchProbableBreak(Model.ShortageDeliveryEntity param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Threading.Tasks.Task<Model.clsZipFile> getExchProbableBreakAsync(Model.ShortageDeliveryEntity param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProbableBreak(Model.ShortageDeliveryEntity param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Threading.Tasks.Task<Model.clsZipFile> getProbableBreakAsync(Model.ShortageDeliveryEntity param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProbableShortage(Model.ShortageDeliveryEntity param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProbableShortDosFile(Model.ShortageDeliveryEntity objShortageDeliveryEntity) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSettlementDetails(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3507,6 +3066,7 @@ namespace BLL
         public bllSlipBookMaster(Model.modUser CurrentUserObj) { }
         public string ExProcSlipBookMast(Model.slipbookdetailsParam vGetProcSlipBookExeParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosSlipMaster(string ccboDepository, string ccboDepositoryBooktype, string tcfilename, int tncopies, int tnFileType, int nchkentDepo, int nchkentSliptype, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getNBFCPoaClientSlipBookMaster(out List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getslipbook(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3530,6 +3090,7 @@ namespace BLL
     {
         public bllSpanInterestCalculation(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile SpanIntCalFillDetails(string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SpaninterestcalculationCSV(string CsvFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSpanPenaltyJV
@@ -3537,7 +3098,6 @@ namespace BLL
         public bllSpanPenaltyJV(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getAccountDetails(Model.AccountDetailsReqParams objAccountDetailsReq, string AccountType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSettlementMaster(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetSpanPenaltyMasters() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile UpdateSpanPenalty(Model.SpanPenaltyJVRequestSC objSpanPenaltyJVRequest, System.DateTime dtTransDate, string strOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3555,7 +3115,6 @@ namespace BLL
     public class bllSpanShortfallMasterDetails
     {
         public bllSpanShortfallMasterDetails(Model.modUser CurrentUserObj) { }
-        public string Chargecodedet(string tcChargeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDetail(string tcChargeCode, double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetSpanshortper(Model.ShortFallMasterSC _List, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -3565,7 +3124,7 @@ namespace BLL
         public bllSpecialTermsConditionBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getSpecialBrokOtherDtls(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetSpecialTermCondBrokerageUpdate(System.Collections.Generic.List<Model.SpecialTermsConditionBrokParam> vSpecialTermsConditionBrokParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetSpecialTermsBrokDetails(string lcClientCode, string tcMainString, string tcSubString, out string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetSpecialTermsBrokDetails(string lcClientCode, string tcMainString, string tcSubString, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void SpecialBrokDele(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcClientcode, string tcScripcode, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3613,6 +3172,7 @@ namespace BLL
         public bllSubBrokVariation(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getSubBrokFillMaster(string Cbranchcode, string lcFilter, string Criteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSubBrokMasterDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetSubBrokVariation(Model.SubBrokerageDetailSC vUccParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetSubBrokVarUpdate(Model.SubBrokerageDetailSC vUccParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3623,14 +3183,6 @@ namespace BLL
         public Model.clsZipFile GetSubGroupMaster(System.Nullable<int> vRecordnumber, bool AllRecords, string vSubGroupCode, bool IsLoadCountry, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSubGroupMasterSearch(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetSubGroupMaster(Model.FullFamilyMaster vSubGroupParam, string UserAction, out string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllSubScrpChg
-    {
-        public bllSubScrpChg(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile FillSubscriptionCharges() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getlookup() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetSubScrpCharge(System.DateTime tdTransactiondate, int tnDatasessionid, string tcFilepath, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcSpecialjv, string tcOffsetaccount, System.DateTime tdJournaldate, string tcSpecialbooktypecode, int tnSpecialvallan, ref string tcOutputfile, string tcChargesfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSydaliaWMSReport
@@ -3659,44 +3211,22 @@ namespace BLL
         public Model.clsZipFile getClientNames(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientsForDeletion() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMatchingClientNames(string ClientCode, string FirmNumber, string lcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getrmscatlookup(rmscatlookup rmscat, ref string[] RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getrmschildcat() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSearchWindow(string strFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getTerm(string tcterminalcode, double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey, string tcoptname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalAccCriteria(string strCondition) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDetails(int? vRecordnumber, bool AllRecords, ref int TotalCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDosFile(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, string strExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile insertfiledirect(Model.filedirectory filedirec, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile insertfilefetch(double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey, string CurrCRUDState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertTerminal(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setrmscatlookup(rmscatlookup rmscat, string tcUseraction, List<rmscatlookup> listselected) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setrmschildcat(rmschildcat rmschild, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setTerm(Model.TerminalEntity o, string tcUseraction, string tcoptname, Model.generalsplitmodify splitmodify, Model.LoginMessageMaster _LoginMessageMaster) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateTerminal(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTerminalBrokerage
     {
         public bllTerminalBrokerage(Model.modUser CurrentUserObj) { }
-        public string GetDosTerminalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosTerminalBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetTerminalBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetTerminalBrokerageUpdate(Model.TerminalBrokerageParam vTerminalBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetTerminalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllThirdHolder
-    {
-        public bllThirdHolder(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getThirdholder(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllTradingmemberMaster
-    {
-        public bllTradingmemberMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcTradingmemberMast(Model.TradingMemberParam vGetProcsTradingMemParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getTradingmemberMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getTraidingClientDetails(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetTerminalBrokerageUpdate(Model.TerminalBrokerageParam vTerminalBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetTerminalBrokerageView(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTransBillDataCheck
@@ -3736,15 +3266,6 @@ namespace BLL
         public string PoaTransferadd(string tcInstructionxmlfile, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveDematReqRegister(string tcDematReqFile, System.DateTime tdTransactiondate, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SavePendingtoInProcess() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string saveSEBIMtfOTP(string cTradexmlfile, string tcMachineIP, string tcDoneAt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllTransactionDeletion
-    {
-        public bllTransactionDeletion(Model.modUser CurrentUserObj) { }
-        public string getClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getTransactionData(string Cashsettlementfilter, string Fosettlementfilter, System.DateTime tdStartdate, string Clientfilter, string Scripfilter, int tnInstitutionalmarker, string Transactiontype, string Excashsettlementfilter, string ExFosettlementfilter, string tchecklockstatus, string tcTradesource) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setDelteFileName(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTransactions
@@ -3769,10 +3290,10 @@ namespace BLL
     public class bllTurnOverBrokerage
     {
         public bllTurnOverBrokerage(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetDosTurnOverBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosTurnOverBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetTurnOverBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, string tcOptionSelected, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetTurnOverBrokerageUpdate(Model.TurnOverBrokerageMasterParam vTurnOverBrokerageMasterParam, string UserAction, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetTurnoverBrokerageView(int? vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string lcDevice, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetTurnoverBrokerageView(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTurnoverBudget
@@ -3785,10 +3306,7 @@ namespace BLL
     public class bllTurnoverChargesRefund
     {
         public bllTurnoverChargesRefund(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile bllTurnoverChargesRefundFill(string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ChequeBounceChargesDetails(Model.getTurnChargesRefund param, out string tcOutputfile, out Model.clsZipFile lozip, out Model.clsZipFile JvOutFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetProductBrokerage(Model.getTurnChargesRefund TurnChargesRefund) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getTurnChargesRefund(Model.getTurnChargesRefund TurnChargesRefund, ref string tcOutputfile, ref Model.clsZipFile SaveFile, ref string jvSaveFileMsg, ref string jvFileSave, ref string dpFileSave, ref string CsvFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SaveChequeBounceChargesDetails(Model.getTurnChargesRefund param, string tcChequexmlfile, out Model.clsZipFile JvOutFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3827,9 +3345,7 @@ namespace BLL
     public class bllUnMarkBankRecon
     {
         public bllUnMarkBankRecon(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getBankResponse(System.Collections.Generic.List<Model.UnMarkBankReconData> lstBankResponse, ref Model.clsZipFile loOutFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCALTATRAContract(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcScripmasterfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile UnMarkBankReco(System.Collections.Generic.List<Model.UnMarkBankReconData> lstUnMarkBankReco, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile UnMarkBankRecon(System.Collections.Generic.List<Model.UnMarkBankReconData> lstUnMarkBankReco, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllUnpledgeRequest
@@ -3853,15 +3369,11 @@ namespace BLL
     public class bllUserConfig
     {
         public bllUserConfig(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetAllTemplates() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public byte[] GetCompanyMastertDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public byte[] GetFormDefaultParam(string cOptionName, int nReportCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetReportSettings() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.OffDeCrExeParm> getUserConfigDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public byte GetFormDefaultParam(string cOptionName, int nReportCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public byte getUserConfigDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SendForgetPassword(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom, out string vVerificationCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.Dictionary<string, string> SendOTP(string cUserID, string cFirmNumber, Model.OtpMedium cOtpMedium) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetUserPassword(string cUserID, string cUserName, string cFirmNumber, string cPassword, string cVerificationCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public void UpdateSelectedTemplate(int ID, string lcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void UserConfig(Model.Login.modUserConfig UserConfig1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public modUser WELTEZASingleSign(string Token, string WELTEZAFirmNo, string WELTEZAFayear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -3877,14 +3389,14 @@ namespace BLL
     {
         public bllVoucharSeriesMaster(Model.modUser CurrentUserObj) { }
         public string ExProcVovSeriesMast(Model.GetVoucharSeriesParam vGetProcVovSeriesMastExeParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getVovSeriesMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllWMSDetails
     {
         public bllWMSDetails(Model.modUser CurrentUserObj) { }
-        public clsZipFile get2or3dpdetails(string Clientcode, string Optiion) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile get2or3dpdetails(string Clientcode, string Optiion) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string WMSUpdateData(string FileName, string Optiion) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -3944,26 +3456,12 @@ namespace BLL
         public string Bloombergcode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllfirstholder
-    {
-        public bllfirstholder(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getfirstholder(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllgetNorkomMast
-    {
-        public bllgetNorkomMast(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getNorkomMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile LD_GetNorkomMast(int tnEntireDate, int tnEntireModified, System.DateTime tdFromDate, System.DateTime tdToDate, int tnEntireBranch, string tcBrcode, int tnEntireRegion, string tcRegCode, ref string p_Error, ref string tcXmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllmutualfundSM
     {
         public bllmutualfundSM(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getcanaraexport(string tcfilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCanclibank(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getdealerrank(Model.dealerranking vparam, out string lcFilename, out Model.clsZipFile tcdealerfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getMFscripexchange(Model.modmutualfundSM vmutualfsm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllstocklimitviolation

@@ -218,7 +218,8 @@ def local(t):
 
 
 def canon(t):
-    return re.sub(r'\b(global::|System\.Collections\.Generic\.|System\.Collections\.ObjectModel\.|System\.Data\.|System\.|Model\.)', '', ' '.join(t.split())).replace(' ', '')
+    t = re.sub(r'\b(global::|System\.Collections\.Generic\.|System\.Collections\.ObjectModel\.|System\.Data\.|System\.|Model\.)', '', ' '.join(t.split())).replace(' ', '')
+    return re.sub(r'\bNullable<(\w+)>', r'\1?', t)
 
 
 def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, lhs_pos):

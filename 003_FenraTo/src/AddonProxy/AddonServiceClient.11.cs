@@ -9,62 +9,26 @@ namespace FenraTo.AddonProxy {
             this.PaymentRequest_Britevan_ClientListAsync(tcMainstring, null);
         }
 
-        /// <summary>
-        /// Pattern shared by every pair of methods in this class. The overload without userState
-        /// forwards null, and the event args then carry null as their UserState. This overload
-        /// queues the work on the dispatcher of Application.Current. That item runs either the
-        /// local business object (TwoTier) or a fresh remote client, and it captures any exception.
-        /// It then queues a second item that raises the Completed event. Both items go through the
-        /// same dispatcher, so the event is raised on that dispatcher's thread, in a later pass
-        /// than the work itself.
-        /// </summary>
         public void PaymentRequest_Britevan_ClientListAsync(string tcMainstring, object userState = null) {
-            // The SendOrPostCallback is created once, on the first call, and reused after that.
-            // The dispatch below goes through Dispatcher.BeginInvoke instead of this callback.
-            if ((this.PaymentRequest_Britevan_ClientListOperationCompleted == null)) {
-                this.PaymentRequest_Britevan_ClientListOperationCompleted = new System.Threading.SendOrPostCallback(this.OnPaymentRequest_Britevan_ClientListOperationCompleted);
-            }
-            // Application.Current must be non-null when this is called. Outside a running WPF
-            // application, this line throws in the caller rather than being reported through the
-            // Completed event.
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                // Declared but only assigned in the remote branch. Each call creates a new client
-                // from ServiceFactory, so calls share no channel state.
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                // Stays null when the work finishes. Otherwise it holds the exception from either
-                // branch, and the event args use it as their Error.
-                Exception _Exception = null;
-                // Stays null if the work throws before the assignment, so handlers must check
-                // Error before reading the result.
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    // TwoTier runs the business layer in process under CurrentUserObj. Otherwise
-                    // the same operation goes through the remote AddonService contract, whose
-                    // parameter order can differ from the local method's.
-                    if (TwoTier) {
-                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).LD_Britevan_PaymentReqClientlist(
-                                          tcMainstring);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.PaymentRequest_Britevan_ClientList(tcMainstring);
-                    }
-                } catch (Exception e) {
-                    // Every exception is caught, including ones from client creation, and passed
-                    // to the handler instead of propagating on the dispatcher.
+                    if (TwoTier)
+                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).PaymentRequest_Britevan_ClientList(tcMainstring);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().PaymentRequest_Britevan_ClientList(tcMainstring);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                // The completion is queued as a separate dispatcher item rather than raised
-                // inline. It therefore runs after the work item has returned and after any items
-                // already waiting in the queue.
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    // With no subscriber, the result and any captured exception are dropped
-                    // silently. Cancelled is always false, because this class offers no
-                    // cancellation.
-                    if (this.PaymentRequest_Britevan_ClientListCompleted != null) this.PaymentRequest_Britevan_ClientListCompleted (this, new PaymentRequest_Britevan_ClientListCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.PaymentRequest_Britevan_ClientListCompleted != null) {
+                        this.PaymentRequest_Britevan_ClientListCompleted(this, new PaymentRequest_Britevan_ClientListCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void PaymentRequest_BritevanAsync(string tcClientCode, int tnIntraday, int IncludeMarginAc) {
@@ -72,40 +36,26 @@ namespace FenraTo.AddonProxy {
         }
 
         public void PaymentRequest_BritevanAsync(string tcClientCode, int tnIntraday, int IncludeMarginAc, object userState = null) {
-            if ((this.PaymentRequest_BritevanOperationCompleted == null)) {
-                this.PaymentRequest_BritevanOperationCompleted = new System.Threading.SendOrPostCallback(this.OnPaymentRequest_BritevanOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
-                // Filled through an out parameter by either branch. Stays null if the call throws
-                // before setting it.
-                System.Collections.Generic.List<double> tnLastReqAmtToken = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<double> tnLastReqAmtToken = default(System.Collections.Generic.List<double>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        // The local business method takes its out list last, while the remote
-                        // contract takes it first (line 62). Keep the argument order matched to
-                        // each signature.
-                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).LD_Britevan_PaymentReq(
-                                          tcClientCode,   tnIntraday,   IncludeMarginAc, out tnLastReqAmtToken);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.PaymentRequest_Britevan(out tnLastReqAmtToken, tcClientCode,
-                                          tnIntraday,   IncludeMarginAc);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).PaymentRequest_Britevan(out tnLastReqAmtToken, tcClientCode, tnIntraday, IncludeMarginAc);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().PaymentRequest_Britevan(out tnLastReqAmtToken, tcClientCode, tnIntraday, IncludeMarginAc);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    // Results[0] is the zip file and Results[1] is the amount list, in that order.
-                    // The generated args type reads them by position.
-                    if (this.PaymentRequest_BritevanCompleted != null) this.PaymentRequest_BritevanCompleted (this, new PaymentRequest_BritevanCompletedEventArgs(new object[] {
-                                mResult,
-                                tnLastReqAmtToken}, _Exception, false, userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.PaymentRequest_BritevanCompleted != null) {
+                        this.PaymentRequest_BritevanCompleted(this, new PaymentRequest_BritevanCompletedEventArgs(new object[] {
+                                mResult, tnLastReqAmtToken}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void ExecYearSpanreverseAsync(Model.OffDeCrExeParm vGetOffDeCrExeParm, System.Collections.Generic.List<Model.getSettlementMaster> _lstSettel) {
@@ -113,37 +63,26 @@ namespace FenraTo.AddonProxy {
         }
 
         public void ExecYearSpanreverseAsync(Model.OffDeCrExeParm vGetOffDeCrExeParm, System.Collections.Generic.List<Model.getSettlementMaster> _lstSettel, object userState = null) {
-            if ((this.ExecYearSpanreverseOperationCompleted == null)) {
-                this.ExecYearSpanreverseOperationCompleted = new System.Threading.SendOrPostCallback(this.OnExecYearSpanreverseOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                System.Collections.Generic.List<Model.clsZipFile> mResult = null;
-                // Error messages come back as an out list beside the results. A null list means
-                // the call threw before producing one.
-                System.Collections.Generic.List<string> lstError = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> lstError = default(System.Collections.Generic.List<string>);
+                System.Collections.Generic.List<Model.clsZipFile> mResult = default(System.Collections.Generic.List<Model.clsZipFile>);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        // The local method has the out list last, and the remote contract has it
-                        // first.
-                        mResult = new BLL.bllOffsetDrCr(CurrentUserObj).ExecYearSpanreverse(
-                                          vGetOffDeCrExeParm,   _lstSettel, out lstError);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.ExecYearSpanreverse(out lstError, vGetOffDeCrExeParm,   _lstSettel);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllOffsetDrCr(CurrentUserObj).ExecYearSpanreverse(out lstError, vGetOffDeCrExeParm, _lstSettel);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().ExecYearSpanreverse(out lstError, vGetOffDeCrExeParm, _lstSettel);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    // Order matters: Results[0] is the result list and Results[1] is lstError.
-                    if (this.ExecYearSpanreverseCompleted != null) this.ExecYearSpanreverseCompleted (this, new ExecYearSpanreverseCompletedEventArgs(new object[] {
-                                mResult,
-                                lstError}, _Exception, false, userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ExecYearSpanreverseCompleted != null) {
+                        this.ExecYearSpanreverseCompleted(this, new ExecYearSpanreverseCompletedEventArgs(new object[] {
+                                mResult, lstError}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void getChqRetDetailsAsync(Model.modChqRetDetailsparam param) {
@@ -151,30 +90,25 @@ namespace FenraTo.AddonProxy {
         }
 
         public void getChqRetDetailsAsync(Model.modChqRetDetailsparam param, object userState = null) {
-            if ((this.getChqRetDetailsOperationCompleted == null)) {
-                this.getChqRetDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetChqRetDetailsOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllChqRetDetails(CurrentUserObj).getChqRetDetails(
-                                          param);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.getChqRetDetails(param);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllChqRetDetails(CurrentUserObj).getChqRetDetails(param);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getChqRetDetails(param);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.getChqRetDetailsCompleted != null) this.getChqRetDetailsCompleted (this, new getChqRetDetailsCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getChqRetDetailsCompleted != null) {
+                        this.getChqRetDetailsCompleted(this, new getChqRetDetailsCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void getStatusMemoDetailsAsync() {
@@ -182,38 +116,26 @@ namespace FenraTo.AddonProxy {
         }
 
         public void getStatusMemoDetailsAsync(object userState = null) {
-            if ((this.getStatusMemoDetailsOperationCompleted == null)) {
-                this.getStatusMemoDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetStatusMemoDetailsOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        // Locally, the role list arrives as an array in the RoleButtonArrey member
-                        // and is copied into the RoleButton list. If the call throws before ToList
-                        // runs, RoleButton keeps whatever value it had before.
-                        mResult = new BLL.bllChqRetDetails(CurrentUserObj).getStatusMemoDetails(
-                                          out RoleButtonArrey); RoleButton = RoleButtonArrey.ToList<string>();
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        // The remote contract fills the RoleButton member directly as a
-                        // List<string>.
-                        mResult = bllObject.getStatusMemoDetails(out RoleButton);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllChqRetDetails(CurrentUserObj).getStatusMemoDetails(out RoleButton);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getStatusMemoDetails(out RoleButton);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    // RoleButton is a member field, not a local. The args therefore carry the
-                    // field's value at the moment this queued item runs.
-                    if (this.getStatusMemoDetailsCompleted != null) this.getStatusMemoDetailsCompleted (this, new getStatusMemoDetailsCompletedEventArgs(new object[] {
-                                mResult,
-                                RoleButton}, _Exception, false, userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getStatusMemoDetailsCompleted != null) {
+                        this.getStatusMemoDetailsCompleted(this, new getStatusMemoDetailsCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void SaveChqRetDetailsAsync(System.Collections.Generic.List<Model.modChqRetDetails> list, Model.modChqRetDetailsparam param) {
@@ -221,31 +143,25 @@ namespace FenraTo.AddonProxy {
         }
 
         public void SaveChqRetDetailsAsync(System.Collections.Generic.List<Model.modChqRetDetails> list, Model.modChqRetDetailsparam param, object userState = null) {
-            if ((this.SaveChqRetDetailsOperationCompleted == null)) {
-                this.SaveChqRetDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OnSaveChqRetDetailsOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                // The save result is a string, and it stays null when an exception is reported.
-                string mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllChqRetDetails(CurrentUserObj).SaveChqRetDetails(
-                                          list,   param);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.SaveChqRetDetails(list,   param);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllChqRetDetails(CurrentUserObj).SaveChqRetDetails(list, param);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().SaveChqRetDetails(list, param);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.SaveChqRetDetailsCompleted != null) this.SaveChqRetDetailsCompleted (this, new SaveChqRetDetailsCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SaveChqRetDetailsCompleted != null) {
+                        this.SaveChqRetDetailsCompleted(this, new SaveChqRetDetailsCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void getLastRowCboxAsync() {
@@ -253,30 +169,25 @@ namespace FenraTo.AddonProxy {
         }
 
         public void getLastRowCboxAsync(object userState = null) {
-            if ((this.getLastRowCboxOperationCompleted == null)) {
-                this.getLastRowCboxOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetLastRowCboxOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                // Returns a plain string list, with no zip file wrapper.
-                System.Collections.Generic.List<string> mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> mResult = default(System.Collections.Generic.List<string>);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
+                    if (TwoTier)
                         mResult = new BLL.bllChqRetDetails(CurrentUserObj).getLastRowCbox();
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.getLastRowCbox();
-                    }
-                } catch (Exception e) {
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getLastRowCbox();
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.getLastRowCboxCompleted != null) this.getLastRowCboxCompleted (this, new getLastRowCboxCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getLastRowCboxCompleted != null) {
+                        this.getLastRowCboxCompleted(this, new getLastRowCboxCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void getChqRetAuditDetailsAsync(Model.modChqRetDetailsparam param) {
@@ -284,30 +195,25 @@ namespace FenraTo.AddonProxy {
         }
 
         public void getChqRetAuditDetailsAsync(Model.modChqRetDetailsparam param, object userState = null) {
-            if ((this.getChqRetAuditDetailsOperationCompleted == null)) {
-                this.getChqRetAuditDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetChqRetAuditDetailsOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllChqRetAuditDetails(CurrentUserObj).getChqRetAuditDetails(
-                                          param);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.getChqRetAuditDetails(param);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllChqRetAuditDetails(CurrentUserObj).getChqRetAuditDetails(param);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getChqRetAuditDetails(param);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.getChqRetAuditDetailsCompleted != null) this.getChqRetAuditDetailsCompleted (this, new getChqRetAuditDetailsCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getChqRetAuditDetailsCompleted != null) {
+                        this.getChqRetAuditDetailsCompleted(this, new getChqRetAuditDetailsCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         /// <summary>
@@ -319,31 +225,22 @@ namespace FenraTo.AddonProxy {
         }
 
         public void getImportClientMasterAsync(string tcFilename, int tnEmailstatus, string tcBendpcode, string tcBendpid, int tcTotalRec, int tcSucessRec, decimal tcRecPrec, object userState = null) {
-            if ((this.getImportClientMasterOperationCompleted == null)) {
-                this.getImportClientMasterOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetImportClientMasterOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllClientMasterImport(CurrentUserObj).getClientImport(
-                                          tcFilename,   tnEmailstatus,   tcBendpcode,   tcBendpid,   tcTotalRec,   tcSucessRec,   tcRecPrec);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.getImportClientMaster(tcFilename,   tnEmailstatus,
-                                          tcBendpcode,   tcBendpid,   tcTotalRec,   tcSucessRec,   tcRecPrec);
-                    }
-                } catch (Exception e) {
+                    mResult = ServiceFactory.CreateAddonServiceClient().getImportClientMaster(tcFilename, tnEmailstatus, tcBendpcode, tcBendpid, tcTotalRec, tcSucessRec, tcRecPrec);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.getImportClientMasterCompleted != null) this.getImportClientMasterCompleted (this, new getImportClientMasterCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getImportClientMasterCompleted != null) {
+                        this.getImportClientMasterCompleted(this, new getImportClientMasterCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         /// <summary>
@@ -355,39 +252,27 @@ namespace FenraTo.AddonProxy {
         }
 
         public void GetDpMasterAsync(Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype, object userState = null) {
-            if ((this.GetDpMasterOperationCompleted == null)) {
-                this.GetDpMasterOperationCompleted = new System.Threading.SendOrPostCallback(this.OnGetDpMasterOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
-                // Starts at 0, so a failed call reports a count of 0 alongside the Error.
-                int vCount = 0;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int vCount = default(int);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpDetails(
-                                          vRecordnumber,   AllRecords,   tcOptiontype, out vCount, out RoleButtonArrey); RoleButton = RoleButtonArrey.ToList<string>();
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        // Remote call: the out parameters (the count and then the roles) come
-                        // before the inputs.
-                        mResult = bllObject.GetDpMaster(out vCount, out RoleButton,
-                                          vRecordnumber,   AllRecords,   tcOptiontype);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpMaster(out vCount, out RoleButton, vRecordnumber, AllRecords, tcOptiontype);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().GetDpMaster(out vCount, out RoleButton, vRecordnumber, AllRecords, tcOptiontype);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    // Positional results: [0] the zip file, [1] the count, [2] the role list.
-                    // These must match the generated args' indexes.
-                    if (this.GetDpMasterCompleted != null) this.GetDpMasterCompleted (this, new GetDpMasterCompletedEventArgs(new object[] {
-                                mResult,
-                                vCount,
-                                RoleButton}, _Exception, false, userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetDpMasterCompleted != null) {
+                        this.GetDpMasterCompleted(this, new GetDpMasterCompletedEventArgs(new object[] {
+                                mResult, vCount, RoleButton}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         /// <summary>
@@ -398,30 +283,25 @@ namespace FenraTo.AddonProxy {
         }
 
         public void getBasketBreakupAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, DateTime OptionName, object userState = null) {
-            if ((this.getBasketBreakupOperationCompleted == null)) {
-                this.getBasketBreakupOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetBasketBreakupOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllBasketBreakup(CurrentUserObj).getBasketBreakup(
-                                          lstBasketBreakUp,   OptionName);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.getBasketBreakup(lstBasketBreakUp,   OptionName);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllBasketBreakup(CurrentUserObj).getBasketBreakup(lstBasketBreakUp, OptionName);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getBasketBreakup(lstBasketBreakUp, OptionName);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.getBasketBreakupCompleted != null) this.getBasketBreakupCompleted (this, new getBasketBreakupCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getBasketBreakupCompleted != null) {
+                        this.getBasketBreakupCompleted(this, new getBasketBreakupCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void getExchangeDetailsWithBookTypeAsync() {
@@ -429,31 +309,22 @@ namespace FenraTo.AddonProxy {
         }
 
         public void getExchangeDetailsWithBookTypeAsync(object userState = null) {
-            if ((this.getExchangeDetailsWithBookTypeOperationCompleted == null)) {
-                this.getExchangeDetailsWithBookTypeOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetExchangeDetailsWithBookTypeOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        // The local method has a different name from the contract operation, but
-                        // it fills the same event.
-                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).GetExchangeDetails();
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.getExchangeDetailsWithBookType();
-                    }
-                } catch (Exception e) {
+                    mResult = ServiceFactory.CreateAddonServiceClient().getExchangeDetailsWithBookType();
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.getExchangeDetailsWithBookTypeCompleted != null) this.getExchangeDetailsWithBookTypeCompleted (this, new getExchangeDetailsWithBookTypeCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getExchangeDetailsWithBookTypeCompleted != null) {
+                        this.getExchangeDetailsWithBookTypeCompleted(this, new getExchangeDetailsWithBookTypeCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void UnMarkBankReconAsync(System.Collections.Generic.List<Model.UnMarkBankReconData> lstUnMarkBankReco, string OptionName) {
@@ -461,32 +332,25 @@ namespace FenraTo.AddonProxy {
         }
 
         public void UnMarkBankReconAsync(System.Collections.Generic.List<Model.UnMarkBankReconData> lstUnMarkBankReco, string OptionName, object userState = null) {
-            if ((this.UnMarkBankReconOperationCompleted == null)) {
-                this.UnMarkBankReconOperationCompleted = new System.Threading.SendOrPostCallback(this.OnUnMarkBankReconOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        // The local business method is UnMarkBankReco, and the remote operation is
-                        // UnMarkBankRecon. Both receive the same list and option name.
-                        mResult = new BLL.bllUnMarkBankRecon(CurrentUserObj).UnMarkBankReco(lstUnMarkBankReco,
-                                          OptionName);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.UnMarkBankRecon(lstUnMarkBankReco, OptionName);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllUnMarkBankRecon(CurrentUserObj).UnMarkBankRecon(lstUnMarkBankReco, OptionName);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().UnMarkBankRecon(lstUnMarkBankReco, OptionName);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.UnMarkBankReconCompleted != null) this.UnMarkBankReconCompleted (this, new UnMarkBankReconCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.UnMarkBankReconCompleted != null) {
+                        this.UnMarkBankReconCompleted(this, new UnMarkBankReconCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void getstockexhcangecodeAsync(string tcOperationtype) {
@@ -494,30 +358,25 @@ namespace FenraTo.AddonProxy {
         }
 
         public void getstockexhcangecodeAsync(string tcOperationtype, object userState = null) {
-            if ((this.getstockexhcangecodeOperationCompleted == null)) {
-                this.getstockexhcangecodeOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetstockexhcangecodeOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                string mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getstockexhcangecode(
-                                          tcOperationtype);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.getstockexhcangecode(tcOperationtype);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getstockexhcangecode(tcOperationtype);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getstockexhcangecode(tcOperationtype);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.getstockexhcangecodeCompleted != null) this.getstockexhcangecodeCompleted (this, new getstockexhcangecodeCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getstockexhcangecodeCompleted != null) {
+                        this.getstockexhcangecodeCompleted(this, new getstockexhcangecodeCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void UpdateBankRecoVoucherDateAsync(Model.BankRecoVoucherDateRequestSC objBankRecoVoucherDateRequestSC) {
@@ -525,68 +384,51 @@ namespace FenraTo.AddonProxy {
         }
 
         public void UpdateBankRecoVoucherDateAsync(Model.BankRecoVoucherDateRequestSC objBankRecoVoucherDateRequestSC, object userState = null) {
-            if ((this.UpdateBankRecoVoucherDateOperationCompleted == null)) {
-                this.UpdateBankRecoVoucherDateOperationCompleted = new System.Threading.SendOrPostCallback(this.OnUpdateBankRecoVoucherDateOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                string mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        // Locally this calls UpdateBankRecoVoucher. The result is a string rather
-                        // than a zip file.
-                        mResult = new BLL.bllBankRecoVoucherDate(CurrentUserObj).UpdateBankRecoVoucher(
-                                          objBankRecoVoucherDateRequestSC);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.UpdateBankRecoVoucherDate(objBankRecoVoucherDateRequestSC);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllBankRecoVoucherDate(CurrentUserObj).UpdateBankRecoVoucherDate(objBankRecoVoucherDateRequestSC);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().UpdateBankRecoVoucherDate(objBankRecoVoucherDateRequestSC);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.UpdateBankRecoVoucherDateCompleted != null) this.UpdateBankRecoVoucherDateCompleted (this, new UpdateBankRecoVoucherDateCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.UpdateBankRecoVoucherDateCompleted != null) {
+                        this.UpdateBankRecoVoucherDateCompleted(this, new UpdateBankRecoVoucherDateCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void getSettlementMasterAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, DateTime tdTransactiondate) {
             this.getSettlementMasterAsync(tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate, null);
         }
 
-        /// <summary>
-        /// All six arguments are forwarded in the same order to both branches.
-        /// </summary>
         public void getSettlementMasterAsync(int tnDatasessionid, int tnAngleselection, string tcExchangecode, string tcBooktypecode, int tnSettlement, DateTime tdTransactiondate, object userState = null) {
-            if ((this.getSettlementMasterOperationCompleted == null)) {
-                this.getSettlementMasterOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetSettlementMasterOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).getSettlementMaster(
-                                          tnDatasessionid,   tnAngleselection,   tcExchangecode,
-                                          tcBooktypecode,   tnSettlement,   tdTransactiondate);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.getSettlementMaster(tnDatasessionid,   tnAngleselection,
-                                          tcExchangecode,   tcBooktypecode,   tnSettlement,   tdTransactiondate);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).getSettlementMaster(tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getSettlementMaster(tnDatasessionid, tnAngleselection, tcExchangecode, tcBooktypecode, tnSettlement, tdTransactiondate);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.getSettlementMasterCompleted != null) this.getSettlementMasterCompleted (this, new getSettlementMasterCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getSettlementMasterCompleted != null) {
+                        this.getSettlementMasterCompleted(this, new getSettlementMasterCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void getSpanPenaltyMastersAsync() {
@@ -594,29 +436,22 @@ namespace FenraTo.AddonProxy {
         }
 
         public void getSpanPenaltyMastersAsync(object userState = null) {
-            if ((this.getSpanPenaltyMastersOperationCompleted == null)) {
-                this.getSpanPenaltyMastersOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetSpanPenaltyMastersOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).GetSpanPenaltyMasters();
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.getSpanPenaltyMasters();
-                    }
-                } catch (Exception e) {
+                    mResult = ServiceFactory.CreateAddonServiceClient().getSpanPenaltyMasters();
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.getSpanPenaltyMastersCompleted != null) this.getSpanPenaltyMastersCompleted (this, new getSpanPenaltyMastersCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getSpanPenaltyMastersCompleted != null) {
+                        this.getSpanPenaltyMastersCompleted(this, new getSpanPenaltyMastersCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         /// <summary>
@@ -627,31 +462,25 @@ namespace FenraTo.AddonProxy {
         }
 
         public void UpdateSpanPenaltyAsync(Model.SpanPenaltyJVRequestSC objSpanPenaltyJVRequest, DateTime dtTransDate, string strOptionName, object userState = null) {
-            if ((this.UpdateSpanPenaltyOperationCompleted == null)) {
-                this.UpdateSpanPenaltyOperationCompleted = new System.Threading.SendOrPostCallback(this.OnUpdateSpanPenaltyOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).UpdateSpanPenalty(objSpanPenaltyJVRequest,
-                                          dtTransDate,   strOptionName);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.UpdateSpanPenalty(objSpanPenaltyJVRequest,   dtTransDate,
-                                          strOptionName);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).UpdateSpanPenalty(objSpanPenaltyJVRequest, dtTransDate, strOptionName);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().UpdateSpanPenalty(objSpanPenaltyJVRequest, dtTransDate, strOptionName);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.UpdateSpanPenaltyCompleted != null) this.UpdateSpanPenaltyCompleted (this, new UpdateSpanPenaltyCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.UpdateSpanPenaltyCompleted != null) {
+                        this.UpdateSpanPenaltyCompleted(this, new UpdateSpanPenaltyCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         /// <summary>
@@ -662,30 +491,25 @@ namespace FenraTo.AddonProxy {
         }
 
         public void getAccountDetailsAsync(Model.AccountDetailsReqParams objAccountDetailsReq, string AccountType, object userState = null) {
-            if ((this.getAccountDetailsOperationCompleted == null)) {
-                this.getAccountDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OngetAccountDetailsOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).getAccountDetails(
-                                          objAccountDetailsReq,   AccountType);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.getAccountDetails(objAccountDetailsReq,   AccountType);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllSpanPenaltyJV(CurrentUserObj).getAccountDetails(objAccountDetailsReq, AccountType);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getAccountDetails(objAccountDetailsReq, AccountType);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.getAccountDetailsCompleted != null) this.getAccountDetailsCompleted (this, new getAccountDetailsCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getAccountDetailsCompleted != null) {
+                        this.getAccountDetailsCompleted(this, new getAccountDetailsCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         public void VerifyDetailsAsync(Model.Form10DBVerificationRequestSC objVerificationReq) {
@@ -693,32 +517,25 @@ namespace FenraTo.AddonProxy {
         }
 
         public void VerifyDetailsAsync(Model.Form10DBVerificationRequestSC objVerificationReq, object userState = null) {
-            if ((this.VerifyDetailsOperationCompleted == null)) {
-                this.VerifyDetailsOperationCompleted = new System.Threading.SendOrPostCallback(this.OnVerifyDetailsOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        // The local path passes an extra false argument that the remote contract
-                        // does not take. The remote service decides that value on its side.
-                        mResult = new BLL.bllForm10DBVerification(CurrentUserObj).VerifyDetails(objVerificationReq,
-                                          false);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.VerifyDetails(objVerificationReq);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllForm10DBVerification(CurrentUserObj).VerifyDetails(objVerificationReq);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().VerifyDetails(objVerificationReq);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    if (this.VerifyDetailsCompleted != null) this.VerifyDetailsCompleted (this, new VerifyDetailsCompletedEventArgs(new object[] {
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.VerifyDetailsCompleted != null) {
+                        this.VerifyDetailsCompleted(this, new VerifyDetailsCompletedEventArgs(new object[] {
                                 mResult}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         /// <summary>
@@ -729,36 +546,26 @@ namespace FenraTo.AddonProxy {
         }
 
         public void GetFirmMasterAsync(string lcException, object userState = null) {
-            if ((this.GetFirmMasterOperationCompleted == null)) {
-                this.GetFirmMasterOperationCompleted = new System.Threading.SendOrPostCallback(this.OnGetFirmMasterOperationCompleted);
-            }
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                FenraTo.AddonProxy.AddonServiceClient bllObject;
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
-                // A second zip file returned through an out parameter. It is null if the call
-                // throws first.
-                Model.clsZipFile ScripExcep = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile ScripExcep = default(Model.clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        // The out parameter comes first in both the local and the remote call.
-                        mResult = new BLL.bllForm10DBVerification(CurrentUserObj).GetFirmMaster(
-                                          out ScripExcep, lcException);
-                    } else {
-                        bllObject = ServiceFactory.CreateAddonServiceClient();
-                        mResult = bllObject.GetFirmMaster(out ScripExcep, lcException);
-                    }
-                } catch (Exception e) {
+                    if (TwoTier)
+                        mResult = new BLL.bllForm10DBVerification(CurrentUserObj).GetFirmMaster(out ScripExcep, lcException);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().GetFirmMaster(out ScripExcep, lcException);
+                }
+                catch (System.Exception e) {
                     _Exception = e;
                 }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(()=>{
-                    // Results[0] is the main result and Results[1] is ScripExcep.
-                    if (this.GetFirmMasterCompleted != null) this.GetFirmMasterCompleted (this, new GetFirmMasterCompletedEventArgs(new object[] {
-                                mResult,
-                                ScripExcep}, _Exception, false, userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetFirmMasterCompleted != null) {
+                        this.GetFirmMasterCompleted(this, new GetFirmMasterCompletedEventArgs(new object[] {
+                                mResult, ScripExcep}, _Exception, false, userState));
+                    }
                 }));
-            }));
+            });
         }
 
         /// <summary>

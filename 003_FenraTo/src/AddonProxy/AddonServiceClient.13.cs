@@ -13,7 +13,25 @@ namespace FenraTo.AddonProxy {
     public partial class AddonServiceClient : System.ServiceModel.ClientBase<AddonService>, AddonService {
         
         public void UpdateHRTEntryDetailsAsync(Model.GlobalOffsetMasterParam vGlobalOffsetMaster, string useraction) {
-            base.Channel.UpdateHRTEntryDetailsAsync(vGlobalOffsetMaster, useraction);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.BLLGlobaloffset(CurrentUserObj).UpdateHRTEntryDetails(vGlobalOffsetMaster, useraction);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().UpdateHRTEntryDetails(vGlobalOffsetMaster, useraction);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.UpdateHRTEntryDetailsCompleted != null) {
+                        this.UpdateHRTEntryDetailsCompleted(this, new UpdateHRTEntryDetailsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string UpdateHRTEntryDetailsAsync(Model.GlobalOffsetMasterParam vGlobalOffsetMaster, string useraction, object userState = null) {
             
@@ -53,7 +71,22 @@ namespace FenraTo.AddonProxy {
             }
         
         public void InsertAutoDetailsAsync(System.Collections.Generic.List<Model.ModelValtetoScheduler> lstDetails) {
-            base.Channel.InsertAutoDetailsAsync(lstDetails);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateAddonServiceClient().InsertAutoDetails(lstDetails);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.InsertAutoDetailsCompleted != null) {
+                        this.InsertAutoDetailsCompleted(this, new InsertAutoDetailsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string InsertAutoDetailsAsync(System.Collections.Generic.List<Model.ModelValtetoScheduler> lstDetails, object userState = null) {
             
@@ -93,7 +126,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void GetHirerchyDetailsAsync() {
-            base.Channel.GetHirerchyDetailsAsync();
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllHirerchymaster(CurrentUserObj).GetHirerchyDetails();
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().GetHirerchyDetails();
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetHirerchyDetailsCompleted != null) {
+                        this.GetHirerchyDetailsCompleted(this, new GetHirerchyDetailsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string GetHirerchyDetailsAsync(object userState = null) {
             
@@ -133,7 +184,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void AddHirerchyMasterAsync(Model.ModHirerchyMaster param) {
-            base.Channel.AddHirerchyMasterAsync(param);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllHirerchymaster(CurrentUserObj).AddHirerchyMaster(param);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().AddHirerchyMaster(param);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.AddHirerchyMasterCompleted != null) {
+                        this.AddHirerchyMasterCompleted(this, new AddHirerchyMasterCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string AddHirerchyMasterAsync(Model.ModHirerchyMaster param, object userState = null) {
             
@@ -173,7 +242,24 @@ namespace FenraTo.AddonProxy {
             }
         
         public void GetHierarchy_DataAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string OptionType) {
-            base.Channel.GetHierarchy_DataAsync(vRecordnumber, AllRecords, OptionType);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int vCount = default(int);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateAddonServiceClient().GetHierarchy_Data(out vCount, out RoleButton, vRecordnumber, AllRecords, OptionType);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetHierarchy_DataCompleted != null) {
+                        this.GetHierarchy_DataCompleted(this, new GetHierarchy_DataCompletedEventArgs(new object[] {
+                                mResult, vCount, RoleButton}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string GetHierarchy_DataAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string OptionType, object userState = null) {
             
@@ -217,7 +303,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void HierarchyExcelDetAsync(string tcSearchKey, string tcsubstring) {
-            base.Channel.HierarchyExcelDetAsync(tcSearchKey, tcsubstring);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllHirerchymaster(CurrentUserObj).HierarchyExcelDet(tcSearchKey, tcsubstring);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().HierarchyExcelDet(tcSearchKey, tcsubstring);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.HierarchyExcelDetCompleted != null) {
+                        this.HierarchyExcelDetCompleted(this, new HierarchyExcelDetCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string HierarchyExcelDetAsync(string tcSearchKey, string tcsubstring, object userState = null) {
             
@@ -257,7 +361,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void SaveDataAsync(Model.ModFEPreferenceDetails mTempSetting, string UserAction) {
-            base.Channel.SaveDataAsync(mTempSetting, UserAction);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.BLLFrontEndPreference(CurrentUserObj).SaveData(mTempSetting, UserAction);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().SaveData(mTempSetting, UserAction);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SaveDataCompleted != null) {
+                        this.SaveDataCompleted(this, new SaveDataCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string SaveDataAsync(Model.ModFEPreferenceDetails mTempSetting, string UserAction, object userState = null) {
             
@@ -297,7 +419,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void GetFrontendTempDataAsync() {
-            base.Channel.GetFrontendTempDataAsync();
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.BLLFrontEndPreference(CurrentUserObj).GetFrontendTempData();
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().GetFrontendTempData();
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetFrontendTempDataCompleted != null) {
+                        this.GetFrontendTempDataCompleted(this, new GetFrontendTempDataCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string GetFrontendTempDataAsync(object userState = null) {
             
@@ -337,7 +477,23 @@ namespace FenraTo.AddonProxy {
             }
         
         public void getMasterDataAsync() {
-            base.Channel.getMasterDataAsync();
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateAddonServiceClient().getMasterData(out RoleButton);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getMasterDataCompleted != null) {
+                        this.getMasterDataCompleted(this, new getMasterDataCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string getMasterDataAsync(object userState = null) {
             
@@ -377,7 +533,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void getKycDocAsync(string ClientCode, string FileType) {
-            base.Channel.getKycDocAsync(ClientCode, FileType);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getKycDoc(ClientCode, FileType);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getKycDoc(ClientCode, FileType);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getKycDocCompleted != null) {
+                        this.getKycDocCompleted(this, new getKycDocCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string getKycDocAsync(string ClientCode, string FileType, object userState = null) {
             
@@ -417,7 +591,26 @@ namespace FenraTo.AddonProxy {
             }
         
         public void getExchfilenameAsync(string tcExchange, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, int tnSettlement) {
-            base.Channel.getExchfilenameAsync(tcExchange, tdTransactiondate, tcFileType, tcBooktypecode, tcBankcode, tcBankfileformat, tnSettlement);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string tcFileFormat = default(string);
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).getExchfilename(tcExchange, tdTransactiondate, tcFileType, tcBooktypecode, tcBankcode, tcBankfileformat, tnSettlement, out tcFileFormat);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getExchfilename(tcExchange, tdTransactiondate, tcFileType, tcBooktypecode, tcBankcode, tcBankfileformat, tnSettlement, out tcFileFormat);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getExchfilenameCompleted != null) {
+                        this.getExchfilenameCompleted(this, new getExchfilenameCompletedEventArgs(new object[] {
+                                mResult, tcFileFormat}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string getExchfilenameAsync(string tcExchange, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, int tnSettlement, object userState = null) {
             
@@ -460,7 +653,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void getCanclibankAsync(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt) {
-            base.Channel.getCanclibankAsync(tcOpt, tnEntireClient, tcStartclientcode, tcEndclientcode, tcClientfilter, FileExt);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllmutualfundSM(CurrentUserObj).getCanclibank(tcOpt, tnEntireClient, tcStartclientcode, tcEndclientcode, tcClientfilter, FileExt);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getCanclibank(tcOpt, tnEntireClient, tcStartclientcode, tcEndclientcode, tcClientfilter, FileExt);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getCanclibankCompleted != null) {
+                        this.getCanclibankCompleted(this, new getCanclibankCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string getCanclibankAsync(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt, object userState = null) {
             
@@ -500,7 +711,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void getcanaraexportAsync(string tcfilename) {
-            base.Channel.getcanaraexportAsync(tcfilename);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllmutualfundSM(CurrentUserObj).getcanaraexport(tcfilename);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getcanaraexport(tcfilename);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getcanaraexportCompleted != null) {
+                        this.getcanaraexportCompleted(this, new getcanaraexportCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string getcanaraexportAsync(string tcfilename, object userState = null) {
             
@@ -577,7 +806,26 @@ namespace FenraTo.AddonProxy {
         }
 
         public void SendForgetPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom) {
-            base.Channel.SendForgetPasswordAsync(cUserID, cUserName, cFirmNumber, cEmailID, cMobileNo, cSendingFrom);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string vVerificationCode = default(string);
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllUserConfig(CurrentUserObj).SendForgetPassword(cUserID, cUserName, cFirmNumber, cEmailID, cMobileNo, cSendingFrom, out vVerificationCode);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().SendForgetPassword(cUserID, cUserName, cFirmNumber, cEmailID, cMobileNo, cSendingFrom, out vVerificationCode);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SendForgetPasswordCompleted != null) {
+                        this.SendForgetPasswordCompleted(this, new SendForgetPasswordCompletedEventArgs(new object[] {
+                                mResult, vVerificationCode}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string SendForgetPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom, object userState = null) {
             
@@ -620,7 +868,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void SetUserPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cPassword, string cVerificationCode) {
-            base.Channel.SetUserPasswordAsync(cUserID, cUserName, cFirmNumber, cPassword, cVerificationCode);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllUserConfig(CurrentUserObj).SetUserPassword(cUserID, cUserName, cFirmNumber, cPassword, cVerificationCode);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().SetUserPassword(cUserID, cUserName, cFirmNumber, cPassword, cVerificationCode);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SetUserPasswordCompleted != null) {
+                        this.SetUserPasswordCompleted(this, new SetUserPasswordCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string SetUserPasswordAsync(string cUserID, string cUserName, string cFirmNumber, string cPassword, string cVerificationCode, object userState = null) {
             
@@ -660,7 +926,27 @@ namespace FenraTo.AddonProxy {
             }
         
         public void getdealerrankAsync(Model.dealerranking vparam) {
-            base.Channel.getdealerrankAsync(vparam);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string lcFilename = default(string);
+                Model.clsZipFile tcdealerfile = default(Model.clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllmutualfundSM(CurrentUserObj).getdealerrank(vparam, out lcFilename, out tcdealerfile);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getdealerrank(vparam, out lcFilename, out tcdealerfile);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getdealerrankCompleted != null) {
+                        this.getdealerrankCompleted(this, new getdealerrankCompletedEventArgs(new object[] {
+                                mResult, lcFilename, tcdealerfile}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string getdealerrankAsync(Model.dealerranking vparam, object userState = null) {
             
@@ -706,7 +992,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void GetFormDefaultParamAsync(string cOptionName, int nReportCode) {
-            base.Channel.GetFormDefaultParamAsync(cOptionName, nReportCode);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                byte mResult = default(byte);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllUserConfig(CurrentUserObj).GetFormDefaultParam(cOptionName, nReportCode);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().GetFormDefaultParam(cOptionName, nReportCode);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetFormDefaultParamCompleted != null) {
+                        this.GetFormDefaultParamCompleted(this, new GetFormDefaultParamCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string GetFormDefaultParamAsync(string cOptionName, int nReportCode, object userState = null) {
             
@@ -746,7 +1050,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void SaveDefSettingAsync(Model.LayoutSC mParam) {
-            base.Channel.SaveDefSettingAsync(mParam);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).SaveDefSetting(mParam);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().SaveDefSetting(mParam);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SaveDefSettingCompleted != null) {
+                        this.SaveDefSettingCompleted(this, new SaveDefSettingCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string SaveDefSettingAsync(Model.LayoutSC mParam, object userState = null) {
             
@@ -785,7 +1107,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void SendOTPAsync(string cUserID, string cFirmNumber, Model.OtpMedium cOtpMedium) {
-            base.Channel.SendOTPAsync(cUserID, cFirmNumber, cOtpMedium);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.Dictionary<string, string> mResult = default(System.Collections.Generic.Dictionary<string, string>);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllUserConfig(CurrentUserObj).SendOTP(cUserID, cFirmNumber, cOtpMedium);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().SendOTP(cUserID, cFirmNumber, cOtpMedium);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SendOTPCompleted != null) {
+                        this.SendOTPCompleted(this, new SendOTPCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string SendOTPAsync(string cUserID, string cFirmNumber, Model.OtpMedium cOtpMedium, object userState = null) {
             
@@ -825,7 +1165,25 @@ namespace FenraTo.AddonProxy {
             }
         
         public void GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole) {
-            base.Channel.GetRolesDetailsAsync(AddRole, EditRole, DeleteRole);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> mResult = default(System.Collections.Generic.List<string>);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllLDClassLibrary(CurrentUserObj).GetRolesDetails(AddRole, EditRole, DeleteRole);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().GetRolesDetails(AddRole, EditRole, DeleteRole);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetRolesDetailsCompleted != null) {
+                        this.GetRolesDetailsCompleted(this, new GetRolesDetailsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         public string GetRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole, object userState = null) {
             

@@ -31,31 +31,45 @@ namespace FenraTo.AddonProxy {
         
         public event System.EventHandler<ManualpositionCompletedEventArgs> ManualpositionCompleted;
 
-        /// <summary>
-        /// Both the nullable id and the code are forwarded as they are; passing both null is not
-        /// guarded here.
-        /// </summary>
         public void GetCTCLTemplateMasterGridAsync(System.Nullable<int> InstTempID, string InstTempCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetCTCLTemplateMasterGridAsync(InstTempID, InstTempCode);
+                    if (TwoTier)
+                        mResult = new BLL.bllCTCLTemplateMaster(CurrentUserObj).GetCTCLTemplateMasterGrid(out RoleButton, InstTempID, InstTempCode);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().GetCTCLTemplateMasterGrid(out RoleButton, InstTempID, InstTempCode);
                 }
                 catch (System.Exception e) {
-                    System.ComponentModel.AsyncCompletedEventArgs e2 = new System.ComponentModel.AsyncCompletedEventArgs(null, false, userState);
-                    Dispatch(new System.Action<System.ComponentModel.AsyncCompletedEventArgs>(LogoutAsyncOperationCompleted), e2);
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCTCLTemplateMasterGridCompleted != null) {
+                        this.GetCTCLTemplateMasterGridCompleted(this, new GetCTCLTemplateMasterGridCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
         public void getCTCLTemplateInstrumentDetailAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getCTCLTemplateInstrumentDetailAsync();
+                    mResult = ServiceFactory.CreateAddonServiceClient().getCTCLTemplateInstrumentDetail();
                 }
                 catch (System.Exception e) {
-                    System.ComponentModel.AsyncCompletedEventArgs e2 = new System.ComponentModel.AsyncCompletedEventArgs(null, false, userState);
-                    Dispatch(new System.Action<System.ComponentModel.AsyncCompletedEventArgs>(LogoutAsyncOperationCompleted), e2);
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getCTCLTemplateInstrumentDetailCompleted != null) {
+                        this.getCTCLTemplateInstrumentDetailCompleted(this, new getCTCLTemplateInstrumentDetailCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
     }

@@ -1,811 +1,848 @@
 namespace FenraTo.AddonProxy {
     using System.ServiceModel;
     public partial class AddonServiceClient : System.ServiceModel.ClientBase<AddonService>, AddonService {
-        /// <summary>
-        /// OptionName goes unchanged to the server. The proxy does no null or empty check.
-        /// </summary>
         public void GetOffSetDetailsAsync(string OptionName, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetOffSetDetails(delegate (System.IAsyncResult resultp) {
-                        GetOffSetDetailsCompletedEventArgs e = new GetOffSetDetailsCompletedEventArgs(null, null, false, null);
-                                }, userState ,OptionName);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().GetOffSetDetails(OptionName);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetOffSetDetailsCompleted != null) {
+                        this.GetOffSetDetailsCompleted(this, new GetOffSetDetailsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Both strings are forwarded as given. A null is sent as null.
-        /// </summary>
         public void ClientDatatableAsync(string ctxtOffsetac, string SubString, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.ClientDatatable(delegate (System.IAsyncResult resultp) {
-                        ClientDatatableCompletedEventArgs e = new ClientDatatableCompletedEventArgs(null, null, false, null);
-                                }, userState ,ctxtOffsetac,  SubString);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().ClientDatatable(ctxtOffsetac, SubString);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ClientDatatableCompleted != null) {
+                        this.ClientDatatableCompleted(this, new ClientDatatableCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// The list reference is captured by the task, so changes the caller makes to it before the
-        /// task runs can be seen by the request.
-        /// </summary>
         public void OffsetdrcrexeprAsync(System.Collections.Generic.List<Model.OffDeCrExeParm> vGetOffDeCrExeParm, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<Model.OffDeCrExeParm> mResult = default(System.Collections.Generic.List<Model.OffDeCrExeParm>);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.Offsetdrcrexepr(delegate (System.IAsyncResult resultp) {
-                        OffsetdrcrexeprCompletedEventArgs e = new OffsetdrcrexeprCompletedEventArgs(null, null, false, null);
-                                }, userState ,vGetOffDeCrExeParm);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllOffsetDrCr(CurrentUserObj).Offsetdrcrexepr(vGetOffDeCrExeParm);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().Offsetdrcrexepr(vGetOffDeCrExeParm);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.OffsetdrcrexeprCompleted != null) {
+                        this.OffsetdrcrexeprCompleted(this, new OffsetdrcrexeprCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// UserConfig is captured by reference in the task delegate, not copied here.
-        /// </summary>
         public void UserConfigAsync(Model.Login.modUserConfig UserConfig, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.Login.modUserConfig UserConfig1 = default(Model.Login.modUserConfig);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.UserConfig(delegate (System.IAsyncResult resultp) {
-                        UserConfigCompletedEventArgs e = new UserConfigCompletedEventArgs(null, null, false, null);
-                                }, userState ,UserConfig);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        new BLL.bllUserConfig(CurrentUserObj).UserConfig(UserConfig1);
+                    else
+                        ServiceFactory.CreateAddonServiceClient().UserConfig(UserConfig1);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.UserConfigCompleted != null) {
+                        this.UserConfigCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs(_Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes no arguments beyond userState.
-        /// </summary>
         public void getUserConfigDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                byte mResult = default(byte);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getUserConfigDetails(delegate (System.IAsyncResult resultp) {
-                        getUserConfigDetailsCompletedEventArgs e = new getUserConfigDetailsCompletedEventArgs(null, null, false, null);
-                                }, userState);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllUserConfig(CurrentUserObj).getUserConfigDetails();
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getUserConfigDetails();
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getUserConfigDetailsCompleted != null) {
+                        this.getUserConfigDetailsCompleted(this, new getUserConfigDetailsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes no arguments beyond userState.
-        /// </summary>
         public void GetCompanyMastertDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetCompanyMastertDetails(delegate (System.IAsyncResult resultp) {
-                        GetCompanyMastertDetailsCompletedEventArgs e = new GetCompanyMastertDetailsCompletedEventArgs(null, null, false, null);
-                                }, userState);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().GetCompanyMastertDetails();
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCompanyMastertDetailsCompleted != null) {
+                        this.GetCompanyMastertDetailsCompleted(this, new GetCompanyMastertDetailsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes no arguments beyond userState.
-        /// </summary>
         public void GetReportSettingsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetReportSettings(delegate (System.IAsyncResult resultp) {
-                        GetReportSettingsCompletedEventArgs e = new GetReportSettingsCompletedEventArgs(null, null, false, null);
-                                }, userState);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().GetReportSettings();
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetReportSettingsCompleted != null) {
+                        this.GetReportSettingsCompleted(this, new GetReportSettingsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// ID and lcAction are forwarded positionally after userState.
-        /// </summary>
         public void UpdateSelectedTemplateAsync(int ID, string lcAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.UpdateSelectedTemplate(delegate (System.IAsyncResult resultp) {
-                        UpdateSelectedTemplateCompletedEventArgs e = new UpdateSelectedTemplateCompletedEventArgs(null, null, false, null);
-                                }, userState ,ID,  lcAction);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    ServiceFactory.CreateAddonServiceClient().UpdateSelectedTemplate(ID, lcAction);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.UpdateSelectedTemplateCompleted != null) {
+                        this.UpdateSelectedTemplateCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs(_Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes no arguments beyond userState.
-        /// </summary>
         public void GetAllTemplatesAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetAllTemplates(delegate (System.IAsyncResult resultp) {
-                        GetAllTemplatesCompletedEventArgs e = new GetAllTemplatesCompletedEventArgs(null, null, false, null);
-                                }, userState);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().GetAllTemplates();
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetAllTemplatesCompleted != null) {
+                        this.GetAllTemplatesCompleted(this, new GetAllTemplatesCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Nine arguments follow userState. The int and DateTime pairs sit next to each other, so
-        /// their order must be kept exactly as the contract declares.
-        /// </summary>
         public void LD_GetNorkomMastAsync(int tnEntireDate, int tnEntireModified, System.DateTime tdFromDate, System.DateTime tdToDate, int tnEntireBranch, string tcBrcode, int tnEntireRegion, string tcRegCode, string p_Error, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error_ = p_Error;
+                string tcXmlFileName = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    // tdFromDate and tdToDate are both DateTime, so passing them swapped compiles
-                    // without error.
-                    base.Channel.LD_GetNorkomMast(delegate (System.IAsyncResult resultp) {
-                        LD_GetNorkomMastCompletedEventArgs e = new LD_GetNorkomMastCompletedEventArgs(null, null, false, null);
-                                }, userState ,tnEntireDate,  tnEntireModified,  tdFromDate,  tdToDate,  tnEntireBranch,  tcBrcode,  tnEntireRegion,  tcRegCode,  p_Error);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().LD_GetNorkomMast(tnEntireDate, tnEntireModified, tdFromDate, tdToDate, tnEntireBranch, tcBrcode, tnEntireRegion, tcRegCode, ref p_Error_, out tcXmlFileName);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.LD_GetNorkomMastCompleted != null) {
+                        this.LD_GetNorkomMastCompleted(this, new LD_GetNorkomMastCompletedEventArgs(new object[] {
+                                mResult, p_Error_, tcXmlFileName}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes no arguments beyond userState.
-        /// </summary>
         public void getNorkomMasterDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getNorkomMasterDetails(delegate (System.IAsyncResult resultp) {
-                        getNorkomMasterDetailsCompletedEventArgs e = new getNorkomMasterDetailsCompletedEventArgs(null, null, false, null);
-                                }, userState);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().getNorkomMasterDetails(out RoleButton);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getNorkomMasterDetailsCompleted != null) {
+                        this.getNorkomMasterDetailsCompleted(this, new getNorkomMasterDetailsCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes no arguments beyond userState.
-        /// </summary>
         public void getMasterDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getMasterDetails(delegate (System.IAsyncResult resultp) {
-                        getMasterDetailsCompletedEventArgs e = new getMasterDetailsCompletedEventArgs(null, null, false, null);
-                                }, userState);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllDebtCredtAgeing(CurrentUserObj).getMasterDetails(out RoleButton);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getMasterDetails(out RoleButton);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getMasterDetailsCompleted != null) {
+                        this.getMasterDetailsCompleted(this, new getMasterDetailsCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// p_Error is a plain string parameter, so any value the server sets for it cannot come
-        /// back through this argument.
-        /// </summary>
         public void fnClientValidateAsync(string p_str, string p_Error, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.fnClientValidate(delegate (System.IAsyncResult resultp) {
-                        fnClientValidateCompletedEventArgs e = new fnClientValidateCompletedEventArgs(null, null, false, null);
-                                }, userState ,p_str,  p_Error);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().fnClientValidate(p_str, p_Error);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.fnClientValidateCompleted != null) {
+                        this.fnClientValidateCompleted(this, new fnClientValidateCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// p_Error is passed by value here as well, so nothing written to it server-side returns to
-        /// the caller.
-        /// </summary>
         public void getClientDetailsAsync(int tnRowHandle, string tcClientCode, string p_Error, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error_ = p_Error;
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getClientDetails(delegate (System.IAsyncResult resultp) {
-                        getClientDetailsCompletedEventArgs e = new getClientDetailsCompletedEventArgs(null, null, false, null);
-                                }, userState ,tnRowHandle,  tcClientCode,  p_Error);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllInspOfBooks(CurrentUserObj).getClientDetails(tnRowHandle, tcClientCode, ref p_Error_);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getClientDetails(tnRowHandle, tcClientCode, ref p_Error_);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getClientDetailsCompleted != null) {
+                        this.getClientDetailsCompleted(this, new getClientDetailsCompletedEventArgs(new object[] {
+                                mResult, p_Error_}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Three strings go out in the order tcAcCode, tcCheque, p_Error. A mix-up between them
-        /// compiles without error.
-        /// </summary>
         public void getChequeDetailsAsync(string tcAcCode, string tcCheque, string p_Error, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error_ = p_Error;
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getChequeDetails(delegate (System.IAsyncResult resultp) {
-                        getChequeDetailsCompletedEventArgs e = new getChequeDetailsCompletedEventArgs(null, null, false, null);
-                                }, userState ,tcAcCode,  tcCheque,  p_Error);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.BLLPaymentDetails(CurrentUserObj).getChequeDetails(tcAcCode, tcCheque, ref p_Error_);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().getChequeDetails(tcAcCode, tcCheque, ref p_Error_);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getChequeDetailsCompleted != null) {
+                        this.getChequeDetailsCompleted(this, new getChequeDetailsCompletedEventArgs(new object[] {
+                                mResult, p_Error_}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// tnCorrelate comes first, followed by three strings in contract order.
-        /// </summary>
         public void getClientFilterAsync(int tnCorrelate, string tcSeriesBrCode, string tcSearchFilter, string p_Error, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error_ = p_Error;
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getClientFilter(delegate (System.IAsyncResult resultp) {
-                        getClientFilterCompletedEventArgs e = new getClientFilterCompletedEventArgs(null, null, false, null);
-                                }, userState ,tnCorrelate,  tcSeriesBrCode,  tcSearchFilter,  p_Error);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().getClientFilter(tnCorrelate, tcSeriesBrCode, tcSearchFilter, ref p_Error_);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getClientFilterCompleted != null) {
+                        this.getClientFilterCompleted(this, new getClientFilterCompletedEventArgs(new object[] {
+                                mResult, p_Error_}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// All four arguments are strings, so their order is the only thing tying each to its
-        /// contract parameter.
-        /// </summary>
         public void UpdateAutoCashBankAsync(string p_ComionStr, string p_LoginDet, string p_Str, string p_msg, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_msg_ = p_msg;
+                string mResult = default(string);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.UpdateAutoCashBank(delegate (System.IAsyncResult resultp) {
-                        UpdateAutoCashBankCompletedEventArgs e = new UpdateAutoCashBankCompletedEventArgs(null, null, false, null);
-                                }, userState ,p_ComionStr,  p_LoginDet,  p_Str,  p_msg);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().UpdateAutoCashBank(p_ComionStr, p_LoginDet, p_Str, ref p_msg_);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.UpdateAutoCashBankCompleted != null) {
+                        this.UpdateAutoCashBankCompleted(this, new UpdateAutoCashBankCompletedEventArgs(new object[] {
+                                mResult, p_msg_}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Here Clientcode comes before the dates.
-        /// </summary>
         public void getDigitalContractAsync(string Clientcode, System.DateTime StartDate, System.DateTime EndDate, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getDigitalContract(delegate (System.IAsyncResult resultp) {
-                        getDigitalContractCompletedEventArgs e = new getDigitalContractCompletedEventArgs(null, null, false, null);
-                                }, userState ,Clientcode,  StartDate,  EndDate);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().getDigitalContract(Clientcode, StartDate, EndDate);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getDigitalContractCompleted != null) {
+                        this.getDigitalContractCompleted(this, new getDigitalContractCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Here the dates come first and the client code last, the reverse of
-        /// getDigitalContractAsync. Callers moving between the two must reorder their arguments.
-        /// </summary>
         public void getDigitalContractClientAsync(System.DateTime StartDate, System.DateTime EndDate, string tcClientCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getDigitalContractClient(delegate (System.IAsyncResult resultp) {
-                        getDigitalContractClientCompletedEventArgs e = new getDigitalContractClientCompletedEventArgs(null, null, false, null);
-                                }, userState ,StartDate,  EndDate,  tcClientCode);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().getDigitalContractClient(StartDate, EndDate, tcClientCode);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getDigitalContractClientCompleted != null) {
+                        this.getDigitalContractClientCompleted(this, new getDigitalContractClientCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// The list is captured by reference. An empty list is forwarded as is.
-        /// </summary>
         public void DigtalContractAsync(System.Collections.Generic.List<Model.DigitalContract> _DigCont, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.DigtalContract(delegate (System.IAsyncResult resultp) {
-                        DigtalContractCompletedEventArgs e = new DigtalContractCompletedEventArgs(null, null, false, null);
-                                }, userState ,_DigCont);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().DigtalContract(_DigCont);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.DigtalContractCompleted != null) {
+                        this.DigtalContractCompleted(this, new DigtalContractCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes the same list type as DigtalContractAsync but calls a different channel operation.
-        /// </summary>
         public void DigtalContractSaveAsync(System.Collections.Generic.List<Model.DigitalContract> _DigCont, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.DigtalContractSave(delegate (System.IAsyncResult resultp) {
-                        DigtalContractSaveCompletedEventArgs e = new DigtalContractSaveCompletedEventArgs(null, null, false, null);
-                                }, userState ,_DigCont);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllContracts(CurrentUserObj).DigtalContractSave(_DigCont);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().DigtalContractSave(_DigCont);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.DigtalContractSaveCompleted != null) {
+                        this.DigtalContractSaveCompleted(this, new DigtalContractSaveCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Three role strings are forwarded in Add, Edit, Delete order.
-        /// </summary>
         public void CommonRolesDetailsAsync(string AddRole, string EditRole, string DeleteRole, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                string mResult = default(string);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.CommonRolesDetails(delegate (System.IAsyncResult resultp) {
-                        CommonRolesDetailsCompletedEventArgs e = new CommonRolesDetailsCompletedEventArgs(null, null, false, null);
-                                }, userState ,AddRole,  EditRole,  DeleteRole);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().CommonRolesDetails(out RoleButton, AddRole, EditRole, DeleteRole);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.CommonRolesDetailsCompleted != null) {
+                        this.CommonRolesDetailsCompleted(this, new CommonRolesDetailsCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// The start and end strings are forwarded without any range check, so a start after the
-        /// end reaches the server unchanged.
-        /// </summary>
         public void SPBulkVouchDelAsync(string tcStarVou, string tcEndVou, string Option, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.SPBulkVouchDel(delegate (System.IAsyncResult resultp) {
-                        SPBulkVouchDelCompletedEventArgs e = new SPBulkVouchDelCompletedEventArgs(null, null, false, null);
-                                }, userState ,tcStarVou,  tcEndVou,  Option);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().SPBulkVouchDel(tcStarVou, tcEndVou, Option);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SPBulkVouchDelCompleted != null) {
+                        this.SPBulkVouchDelCompleted(this, new SPBulkVouchDelCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Three strings are forwarded positionally in the declared order.
-        /// </summary>
         public void LASClientAutoMarkupAsync(string FirmNumber, string FinancialYear, string SecondFimrnumber, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.LASClientAutoMarkup(delegate (System.IAsyncResult resultp) {
-                        LASClientAutoMarkupCompletedEventArgs e = new LASClientAutoMarkupCompletedEventArgs(null, null, false, null);
-                                }, userState ,FirmNumber,  FinancialYear,  SecondFimrnumber);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().LASClientAutoMarkup(FirmNumber, FinancialYear, SecondFimrnumber);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.LASClientAutoMarkupCompleted != null) {
+                        this.LASClientAutoMarkupCompleted(this, new LASClientAutoMarkupCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// The list is captured by reference. An empty list is forwarded as is.
-        /// </summary>
         public void ShortageTradeFileScAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstShortageTrade, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.ShortageTradeFileSc(delegate (System.IAsyncResult resultp) {
-                        ShortageTradeFileScCompletedEventArgs e = new ShortageTradeFileScCompletedEventArgs(null, null, false, null);
-                                }, userState ,lstShortageTrade);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().ShortageTradeFileSc(lstShortageTrade);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ShortageTradeFileScCompleted != null) {
+                        this.ShortageTradeFileScCompleted(this, new ShortageTradeFileScCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Uses the same list element type as the other margin-list calls in this class.
-        /// </summary>
         public void getArbitrialCloseOutAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstArbitrialCloseOut, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getArbitrialCloseOut(delegate (System.IAsyncResult resultp) {
-                        getArbitrialCloseOutCompletedEventArgs e = new getArbitrialCloseOutCompletedEventArgs(null, null, false, null);
-                                }, userState ,lstArbitrialCloseOut);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().getArbitrialCloseOut(lstArbitrialCloseOut);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getArbitrialCloseOutCompleted != null) {
+                        this.getArbitrialCloseOutCompleted(this, new getArbitrialCloseOutCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
-        /// <summary>
-        /// Takes no arguments beyond userState.
-        /// </summary>
         public void ExchangeMasterAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.ExchangeMaster(delegate (System.IAsyncResult resultp) {
-                        ExchangeMasterCompletedEventArgs e = new ExchangeMasterCompletedEventArgs(null, null, false, null);
-                                }, userState);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).ExchangeMaster();
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().ExchangeMaster();
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ExchangeMasterCompleted != null) {
+                        this.ExchangeMasterCompleted(this, new ExchangeMasterCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// The parameter has the same name as the method and is forwarded as a string.
-        /// </summary>
         public void NilBrokerageAsync(string NilBrokerage, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string NilBrokerage1 = default(string);
+                string mResult = default(string);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.NilBrokerage(delegate (System.IAsyncResult resultp) {
-                        NilBrokerageCompletedEventArgs e = new NilBrokerageCompletedEventArgs(null, null, false, null);
-                                }, userState ,NilBrokerage);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().NilBrokerage(NilBrokerage1);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.NilBrokerageCompleted != null) {
+                        this.NilBrokerageCompleted(this, new NilBrokerageCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// tnReInitilization is a string despite its prefix, and is sent as given.
-        /// </summary>
         public void JournalVoucherReinitilizeAsync(string VoucherType, string tnReInitilization, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.JournalVoucherReinitilize(delegate (System.IAsyncResult resultp) {
-                        JournalVoucherReinitilizeCompletedEventArgs e = new JournalVoucherReinitilizeCompletedEventArgs(null, null, false, null);
-                                }, userState ,VoucherType,  tnReInitilization);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().JournalVoucherReinitilize(VoucherType, tnReInitilization);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.JournalVoucherReinitilizeCompleted != null) {
+                        this.JournalVoucherReinitilizeCompleted(this, new JournalVoucherReinitilizeCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes no arguments beyond userState.
-        /// </summary>
         public void GetTotalVoucherAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int mResult = default(int);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetTotalVoucher(delegate (System.IAsyncResult resultp) {
-                        GetTotalVoucherCompletedEventArgs e = new GetTotalVoucherCompletedEventArgs(null, null, false, null);
-                                }, userState);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().GetTotalVoucher();
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetTotalVoucherCompleted != null) {
+                        this.GetTotalVoucherCompleted(this, new GetTotalVoucherCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// The parameter name matches getBasketBreakupAsync, but this method calls GetHavalaCopySC.
-        /// </summary>
         public void GetHavalaCopySCAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetHavalaCopySC(delegate (System.IAsyncResult resultp) {
-                        GetHavalaCopySCCompletedEventArgs e = new GetHavalaCopySCCompletedEventArgs(null, null, false, null);
-                                }, userState ,lstBasketBreakUp);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().GetHavalaCopySC(lstBasketBreakUp);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetHavalaCopySCCompleted != null) {
+                        this.GetHavalaCopySCCompleted(this, new GetHavalaCopySCCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Same list type and parameter name as GetHavalaCopySCAsync, but this method calls
-        /// GetCommodityDeliverySC.
-        /// </summary>
         public void GetCommodityDeliverySCAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetCommodityDeliverySC(delegate (System.IAsyncResult resultp) {
-                        GetCommodityDeliverySCCompletedEventArgs e = new GetCommodityDeliverySCCompletedEventArgs(null, null, false, null);
-                                }, userState ,lstBasketBreakUp);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().GetCommodityDeliverySC(lstBasketBreakUp);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCommodityDeliverySCCompleted != null) {
+                        this.GetCommodityDeliverySCCompleted(this, new GetCommodityDeliverySCCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Only the list is sent besides userState.
-        /// </summary>
         public void ProductStockMovementAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstProductStockMovement, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.ProductStockMovement(delegate (System.IAsyncResult resultp) {
-                        ProductStockMovementCompletedEventArgs e = new ProductStockMovementCompletedEventArgs(null, null, false, null);
-                                }, userState ,lstProductStockMovement);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().ProductStockMovement(lstProductStockMovement);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ProductStockMovementCompleted != null) {
+                        this.ProductStockMovementCompleted(this, new ProductStockMovementCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
-        /// <summary>
-        /// Nine arguments with ints and strings interleaved. Order must match the contract exactly,
-        /// since swapping lnSegment and Segment changes types but other swaps compile without
-        /// error.
-        /// </summary>
         public void EffectiveLedgerBalSCAsync(string ClientCode, int lnSegment, string Segment, System.DateTime TransDate, int lnExportclearbalance, int lnForthadddr, string tcOption, string tcMainstring, int tnEntirecompanies, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string tcFileName = default(string);
+                Model.clsZipFile vFileDetail = default(Model.clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.EffectiveLedgerBalSC(delegate (System.IAsyncResult resultp) {
-                        EffectiveLedgerBalSCCompletedEventArgs e = new EffectiveLedgerBalSCCompletedEventArgs(null, null, false, null);
-                                }, userState ,ClientCode,  lnSegment,  Segment,  TransDate,  lnExportclearbalance,  lnForthadddr,  tcOption,  tcMainstring,  tnEntirecompanies);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().EffectiveLedgerBalSC(out tcFileName, out vFileDetail, ClientCode, lnSegment, Segment, TransDate, lnExportclearbalance, lnForthadddr, tcOption, tcMainstring, tnEntirecompanies);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.EffectiveLedgerBalSCCompleted != null) {
+                        this.EffectiveLedgerBalSCCompleted(this, new EffectiveLedgerBalSCCompletedEventArgs(new object[] {
+                                mResult, tcFileName, vFileDetail}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Uses the same element type as UnMarkBankReconAsync but sends no option string.
-        /// </summary>
         public void BankResponseFileSCAsync(System.Collections.Generic.List<Model.UnMarkBankReconData> lstBankResponse, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile loOutFile = default(Model.clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.BankResponseFileSC(delegate (System.IAsyncResult resultp) {
-                        BankResponseFileSCCompletedEventArgs e = new BankResponseFileSCCompletedEventArgs(null, null, false, null);
-                                }, userState ,lstBankResponse);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().BankResponseFileSC(out loOutFile, lstBankResponse);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.BankResponseFileSCCompleted != null) {
+                        this.BankResponseFileSCCompleted(this, new BankResponseFileSCCompletedEventArgs(new object[] {
+                                mResult, loOutFile}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// The list comes before the date.
-        /// </summary>
         public void NoDmtDeliverySCAsync(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstNoDmtDelivery, System.DateTime tdTransDate, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.NoDmtDeliverySC(delegate (System.IAsyncResult resultp) {
-                        NoDmtDeliverySCCompletedEventArgs e = new NoDmtDeliverySCCompletedEventArgs(null, null, false, null);
-                                }, userState ,lstNoDmtDelivery,  tdTransDate);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().NoDmtDeliverySC(lstNoDmtDelivery, tdTransDate);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.NoDmtDeliverySCCompleted != null) {
+                        this.NoDmtDeliverySCCompleted(this, new NoDmtDeliverySCCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes no arguments beyond userState.
-        /// </summary>
         public void RefreshMisMarketRateScAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.RefreshMisMarketRateSc(delegate (System.IAsyncResult resultp) {
-                        RefreshMisMarketRateScCompletedEventArgs e = new RefreshMisMarketRateScCompletedEventArgs(null, null, false, null);
-                                }, userState);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllMarketRate(CurrentUserObj).RefreshMisMarketRateSc(out RoleButton);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().RefreshMisMarketRateSc(out RoleButton);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.RefreshMisMarketRateScCompleted != null) {
+                        this.RefreshMisMarketRateScCompleted(this, new RefreshMisMarketRateScCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// The list is captured by reference until the task runs.
-        /// </summary>
         public void SaveMarketRateAsync(System.Collections.Generic.List<Model.NBFCValData> lstMisMarketRateData, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.SaveMarketRate(delegate (System.IAsyncResult resultp) {
-                        SaveMarketRateCompletedEventArgs e = new SaveMarketRateCompletedEventArgs(null, null, false, null);
-                                }, userState ,lstMisMarketRateData);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllMarketRate(CurrentUserObj).SaveMarketRate(lstMisMarketRateData);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().SaveMarketRate(lstMisMarketRateData);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SaveMarketRateCompleted != null) {
+                        this.SaveMarketRateCompleted(this, new SaveMarketRateCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// tnSettlement sits between strings, so it cannot be confused with them at compile time.
-        /// </summary>
         public void GetCALTATRAContractSpecificationAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcScripmasterfile, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetCALTATRAContractSpecification(delegate (System.IAsyncResult resultp) {
-                        GetCALTATRAContractSpecificationCompletedEventArgs e = new GetCALTATRAContractSpecificationCompletedEventArgs(null, null, false, null);
-                                }, userState ,tcExchangecode,  tcBooktypecode,  tnSettlement,  tcScripmasterfile);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllContracts(CurrentUserObj).GetCALTATRAContractSpecification(tcExchangecode, tcBooktypecode, tnSettlement, tcScripmasterfile);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().GetCALTATRAContractSpecification(tcExchangecode, tcBooktypecode, tnSettlement, tcScripmasterfile);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCALTATRAContractSpecificationCompleted != null) {
+                        this.GetCALTATRAContractSpecificationCompleted(this, new GetCALTATRAContractSpecificationCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// The two dates come before OptionName. Swapping the dates compiles without error.
-        /// </summary>
         public void GetSolvazaScripAsync(System.DateTime tdFromDate, System.DateTime tdToDate, string OptionName, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetSolvazaScrip(delegate (System.IAsyncResult resultp) {
-                        GetSolvazaScripCompletedEventArgs e = new GetSolvazaScripCompletedEventArgs(null, null, false, null);
-                                }, userState ,tdFromDate,  tdToDate,  OptionName);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().GetSolvazaScrip(tdFromDate, tdToDate, OptionName);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetSolvazaScripCompleted != null) {
+                        this.GetSolvazaScripCompleted(this, new GetSolvazaScripCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// From and to dates are forwarded unchanged. Nothing here checks that from is before to.
-        /// </summary>
         public void AuditNotionalMFScAsync(System.DateTime tdFromDate, System.DateTime tdToDate, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.AuditNotionalMFSc(delegate (System.IAsyncResult resultp) {
-                        AuditNotionalMFScCompletedEventArgs e = new AuditNotionalMFScCompletedEventArgs(null, null, false, null);
-                                }, userState ,tdFromDate,  tdToDate);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().AuditNotionalMFSc(tdFromDate, tdToDate);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.AuditNotionalMFScCompleted != null) {
+                        this.AuditNotionalMFScCompleted(this, new AuditNotionalMFScCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes no arguments beyond userState.
-        /// </summary>
         public void GetBranchDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetBranchDetails(delegate (System.IAsyncResult resultp) {
-                        GetBranchDetailsCompletedEventArgs e = new GetBranchDetailsCompletedEventArgs(null, null, false, null);
-                                }, userState);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().GetBranchDetails();
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetBranchDetailsCompleted != null) {
+                        this.GetBranchDetailsCompleted(this, new GetBranchDetailsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// Takes a single parameter object, unlike OffsetdrcrexeprAsync, which takes a list.
-        /// </summary>
         public void SebiMtfOffsetdrcrAsync(Model.OffDeCrExeParm vGetOffDeCrExeParm, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile tcOutputfile = default(Model.clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.SebiMtfOffsetdrcr(delegate (System.IAsyncResult resultp) {
-                        SebiMtfOffsetdrcrCompletedEventArgs e = new SebiMtfOffsetdrcrCompletedEventArgs(null, null, false, null);
-                                }, userState ,vGetOffDeCrExeParm);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllOffsetDrCr(CurrentUserObj).SebiMtfOffsetdrcr(out tcOutputfile, vGetOffDeCrExeParm);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().SebiMtfOffsetdrcr(out tcOutputfile, vGetOffDeCrExeParm);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SebiMtfOffsetdrcrCompleted != null) {
+                        this.SebiMtfOffsetdrcrCompleted(this, new SebiMtfOffsetdrcrCompletedEventArgs(new object[] {
+                                mResult, tcOutputfile}, _Exception, false, userState));
+                    }
+                }));
             });
         }
-        /// <summary>
-        /// vRecordnumber may be null and is forwarded together with AllRecords.
-        /// </summary>
         public void getHRTEntryDetailsAsync(System.Nullable<int> vRecordnumber, bool AllRecords, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate () {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int vCount = default(int);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.getHRTEntryDetails(delegate (System.IAsyncResult resultp) {
-                        getHRTEntryDetailsCompletedEventArgs e = new getHRTEntryDetailsCompletedEventArgs(null, null, false, null);
-                                }, userState ,vRecordnumber,  AllRecords);
-                } catch (System.Exception ex) {
-                    if ((((System.ServiceModel.ICommunicationObject)(this)).State == System.ServiceModel.CommunicationState.Closed)) {
-                    }
-                    else {
-                        ((System.ServiceModel.ICommunicationObject)(this)).Abort();
-                    }
+                    mResult = ServiceFactory.CreateAddonServiceClient().getHRTEntryDetails(out vCount, out RoleButton, vRecordnumber, AllRecords);
                 }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getHRTEntryDetailsCompleted != null) {
+                        this.getHRTEntryDetailsCompleted(this, new getHRTEntryDetailsCompletedEventArgs(new object[] {
+                                mResult, vCount, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
     }

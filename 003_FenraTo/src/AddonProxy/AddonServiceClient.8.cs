@@ -373,45 +373,28 @@ namespace FenraTo.AddonProxy
         #endregion
 
         #region "LD_Payrequest"
-        /// <summary>
-        /// The p_Error and p_Date values passed in are never read. Both calls assign them as out
-        /// parameters, and the lambda captures the parameters themselves, so the completion sees
-        /// the values the call produced.
-        /// </summary>
-        public void LD_PayrequestAsync(string tcFirmselection, string tcFinancialyear, string tcCodeSelection, string tcPaycategory, string tcProducts, string tcBranch, int tnBranch, string tcNBFC, int tnIntraday, int tnIncludeMargin, int tnIgnoreSubBroker, string p_Error, string p_Date, object userState = null)
-        {
-            var vWorker = new System.ComponentModel.BackgroundWorker();
-            vWorker.DoWork += delegate (object s1, DoWorkEventArgs e1)
-            {
-                Exception _Exception = null;
-                Model.clsZipFile mResult = null;
-
-                try
-                {
-                    if (TwoTier == true)
-                    {
-                        // If the call throws before assigning them, p_Error and p_Date keep the
-                        // caller's original values in the completion args.
-                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).LD_Payrequest(tcFirmselection, tcFinancialyear, tcCodeSelection, tcPaycategory, tcProducts, tcBranch, tnBranch, tcNBFC, tnIntraday, tnIncludeMargin, tnIgnoreSubBroker, out p_Error, out p_Date);
-                    }
+        public void LD_PayrequestAsync(string tcFirmselection, string tcFinancialyear, string tcCodeSelection, string tcPaycategory, string tcProducts, string tcBranch, int tnBranch, string tcNBFC, int tnIntraday, int tnIncludeMargin, int tnIgnoreSubBroker, string p_Error, string p_Date, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error_ = p_Error;
+                string p_Date_ = p_Date;
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllPaymentRequest(CurrentUserObj).LD_Payrequest(tcFirmselection, tcFinancialyear, tcCodeSelection, tcPaycategory, tcProducts, tcBranch, tnBranch, tcNBFC, tnIntraday, tnIncludeMargin, tnIgnoreSubBroker, ref p_Error_, ref p_Date_);
                     else
-                    {
-                        AddonServiceClient client1 = ServiceFactory.CreateAddonServiceClient();
-                        mResult = client1.LD_Payrequest(tcFirmselection, tcFinancialyear, tcCodeSelection, tcPaycategory, tcProducts, tcBranch, tnBranch, tcNBFC, tnIntraday, tnIncludeMargin, tnIgnoreSubBroker, out p_Error, out p_Date);
+                        mResult = ServiceFactory.CreateAddonServiceClient().LD_Payrequest(tcFirmselection, tcFinancialyear, tcCodeSelection, tcPaycategory, tcProducts, tcBranch, tnBranch, tcNBFC, tnIntraday, tnIncludeMargin, tnIgnoreSubBroker, ref p_Error_, ref p_Date_);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.LD_PayrequestCompleted != null) {
+                        this.LD_PayrequestCompleted(this, new LD_PayrequestCompletedEventArgs(new object[] {
+                                mResult, p_Error_, p_Date_}, _Exception, false, userState));
                     }
-                }
-                catch (Exception ex)
-                {
-                    _Exception = ex;
-                }
-
-                System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate
-                {
-                    if (this.LD_PayrequestCompleted != null)
-                        this.LD_PayrequestCompleted(this, new LD_PayrequestCompletedEventArgs(new object[] { mResult, p_Date, p_Error }, _Exception, false, userState));
-                });
-            };
-            vWorker.RunWorkerAsync();
+                }));
+            });
         }
         #endregion
 

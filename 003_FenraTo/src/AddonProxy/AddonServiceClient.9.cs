@@ -62,27 +62,23 @@ namespace FenraTo.AddonProxy {
         }
         
         public void getCTCLTemplateMasterGridAsync(System.Nullable<int> InstTempID,string InstTempCode, object userState) {
-            AddonServiceClient OBJ = this;
-            System.Threading.Tasks.Task.Factory.StartNew(delegate() {
-                Model.clsZipFile _result = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
-                    if (OBJ.TwoTier) {
-                        _result = new BLL.bllCTCLTemplateMaster(this.CurrentUserObj).getCTCLTemplateMasterGrid(InstTempID,InstTempCode, ref this.RoleButtonArrey);
-                        this.RoleButton = new List<string>(RoleButtonArrey);
-                    }
-                    else {
-                        AddonServiceClient client = ServiceFactory.CreateAddonServiceClient();
-                        _result = client.GetCTCLTemplateMasterGrid(out this.RoleButton, InstTempID, InstTempCode);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllCTCLTemplateMaster(CurrentUserObj).GetCTCLTemplateMasterGrid(out RoleButton, InstTempID, InstTempCode);
+                    else
+                        mResult = ServiceFactory.CreateAddonServiceClient().GetCTCLTemplateMasterGrid(out RoleButton, InstTempID, InstTempCode);
                 }
-                catch (Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(delegate() {
-                    if ((this.getCTCLTemplateMasterGridCompleted != null)) {
-                        this.getCTCLTemplateMasterGridCompleted(this, new GetCTCLTemplateMasterGridCompletedEventArgs(new object[] {
-                                                        _result, RoleButton}, _Exception, false, userState));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCTCLTemplateMasterGridCompleted != null) {
+                        this.GetCTCLTemplateMasterGridCompleted(this, new GetCTCLTemplateMasterGridCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
                     }
                 }));
             });

@@ -5,25 +5,16 @@ namespace FenraTo.DayToDayProxy {
     public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<DayToDayService>, DayToDayService {
         
         /// <remarks/>
-        public event System.EventHandler<ImportUpdateCompletedEventArgs> ImportUpdateCompleted {
-            add { AddCompletedHandler(ref abko, value); }
-            remove { RemoveCompletedHandler(ref abko, value); }
-        }
+        public event System.EventHandler<ImportUpdateCompletedEventArgs> ImportUpdateCompleted;
 
         /// <remarks/>
         public event System.EventHandler<getColCashEquilanDetailsCompletedEventArgs> getColCashEquilanDetailsCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<ColCashEquilanGridDetailsCompletedEventArgs> ColCashEquilanGridDetailsCompleted {
-            add { AddCompletedHandler(ref abkq, value); }
-            remove { RemoveCompletedHandler(ref abkq, value); }
-        }
+        public event System.EventHandler<ColCashEquilanGridDetailsCompletedEventArgs> ColCashEquilanGridDetailsCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<UpdCashEquApprlCompletedEventArgs> UpdCashEquApprlCompleted {
-            add { AddCompletedHandler(ref abkr, value); }
-            remove { RemoveCompletedHandler(ref abkr, value); }
-        }
+        public event System.EventHandler<UpdCashEquApprlCompletedEventArgs> UpdCashEquApprlCompleted;
 
         /// <remarks/>
         public event System.EventHandler<getCompanyDetailsCompletedEventArgs> getCompanyDetailsCompleted;
@@ -71,10 +62,7 @@ namespace FenraTo.DayToDayProxy {
         public event System.EventHandler<ChangeDeliveryStatusCompletedEventArgs> ChangeDeliveryStatusCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<getClientdefaulterCompletedEventArgs> getClientdefaulterCompleted {
-            add { AddCompletedHandler(ref ablh, value); }
-            remove { RemoveCompletedHandler(ref ablh, value); }
-        }
+        public event System.EventHandler<getClientdefaulterCompletedEventArgs> getClientdefaulterCompleted;
         
         /// <remarks/>
         public event System.EventHandler<updateDefTagCompletedEventArgs> updateDefTagCompleted;

@@ -34,18 +34,23 @@ namespace FenraTo.DayToDayProxy
 
         public event System.EventHandler<ExchangerecpayconversionCompletedEventArgs> ExchangerecpayconversionCompleted;
 
-        /// <summary>
-        /// Each Async member starts a Task on the default scheduler and returns void. Calls made
-        /// back to back can therefore reach the channel in any order, and no ordering between them
-        /// is guaranteed.
-        /// </summary>
-        public void MenuLevelAsync(object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate
-            {
-                // The channel comes from ClientBase. This call runs off the calling thread, so
-                // code that reads UI state must not depend on it.
-                base.Channel.MenuLevel();
+        public void MenuLevelAsync(object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int SessionLimit = default(int);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateDayToDayClient().MenuLevel(out SessionLimit);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.MenuLevelCompleted != null) {
+                        this.MenuLevelCompleted(this, new MenuLevelCompletedEventArgs(new object[] {
+                                mResult, SessionLimit}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
@@ -57,15 +62,27 @@ namespace FenraTo.DayToDayProxy
             });
         }
 
-        /// <summary>
-        /// Values are captured by the closure when the method is called. DateTime and string are
-        /// immutable, so later changes in the caller do not reach the task.
-        /// </summary>
-        public void bentoclientDetailsAsync(System.DateTime TranDate, string Option, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate
-            {
-                base.Channel.bentoclientDetails(TranDate, Option);
+        public void bentoclientDetailsAsync(System.DateTime TranDate, string Option, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string POADate = default(string);
+                string FinDrCr = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllBenToClient(CurrentUserObj).bentoclientDetails(out POADate, out FinDrCr, TranDate, Option);
+                    else
+                        mResult = ServiceFactory.CreateDayToDayClient().bentoclientDetails(out POADate, out FinDrCr, TranDate, Option);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.bentoclientDetailsCompleted != null) {
+                        this.bentoclientDetailsCompleted(this, new bentoclientDetailsCompletedEventArgs(new object[] {
+                                mResult, POADate, FinDrCr}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 

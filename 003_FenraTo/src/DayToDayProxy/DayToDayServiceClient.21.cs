@@ -24,24 +24,70 @@ namespace FenraTo.DayToDayProxy {
             Task.Factory.StartNew(delegate { base.Channel.GetClientCumulativeorddet(tcExchangecode, tcBooktypecode, tnSettlement, tcClientCode, tcScripCode, tnBlockdeal, tnInstmark, tcBuySell, tnStrikeprice, tcOptiontype, tbCashSegment, tcMenuOptiontype, tnProductcode); });
         }
         
-        /// <summary>
-        /// _ListContract is captured by reference, so the caller should not refill or clear it
-        /// while the print request may still be pending.
-        /// </summary>
         public void GetExContractprintAsync(System.Collections.Generic.List<Model.Institutionalsumm> _ListContract, System.DateTime tdTrandate, int tnInstrateupdate, string tcOutput, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcScripfilter, int tnPrintbouncedcontract, string tcClientfilter, int tnOnlyfailures, int tnSortorder, int tnNewFormat, int tnUseStrikeprice, string tcOptionname, bool tblasttradedt, int tnNoofCopies, int tnGSTContract, string tcBuysellindicator, int tnEnableclearcorp, int tnentireproduct, int tnproductcode, object userState = null) {
-            Task.Factory.StartNew(delegate { base.Channel.GetExContractprint(_ListContract, tdTrandate, tnInstrateupdate, tcOutput, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, tcScripfilter, tnPrintbouncedcontract, tcClientfilter, tnOnlyfailures, tnSortorder, tnNewFormat, tnUseStrikeprice, tcOptionname, tblasttradedt, tnNoofCopies, tnGSTContract, tcBuysellindicator, tnEnableclearcorp, tnentireproduct, tnproductcode); });
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string lcXmlFile = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateDayToDayClient().GetExContractprint(out lcXmlFile, _ListContract, tdTrandate, tnInstrateupdate, tcOutput, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, tcScripfilter, tnPrintbouncedcontract, tcClientfilter, tnOnlyfailures, tnSortorder, tnNewFormat, tnUseStrikeprice, tcOptionname, tblasttradedt, tnNoofCopies, tnGSTContract, tcBuysellindicator, tnEnableclearcorp, tnentireproduct, tnproductcode);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetExContractprintCompleted != null) {
+                        this.GetExContractprintCompleted(this, new GetExContractprintCompletedEventArgs(new object[] {
+                                mResult, lcXmlFile}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         
-        /// <summary>
-        /// mlist follows the same rule as the other list arguments: it is read when the task runs,
-        /// not at call time.
-        /// </summary>
         public void GetSTPClientDetAsync(string tcCashsettlementfilter, string tcExCashsettlementfilter, string tcClientfilter, System.DateTime tdTransactiondate, string tcFileformat, int tnBatchno, string tcExportforprovider, string tcfilepathforFT, string tcfilepathforNSDL, string tcfilepathforNSEIT, bool tbCashsegment, System.Collections.Generic.List<Model.Institutionalsumm> mlist, int tnSinglestp, int tnNewformat, object userState = null) {
-            Task.Factory.StartNew(delegate { base.Channel.GetSTPClientDet(tcCashsettlementfilter, tcExCashsettlementfilter, tcClientfilter, tdTransactiondate, tcFileformat, tnBatchno, tcExportforprovider, tcfilepathforFT, tcfilepathforNSDL, tcfilepathforNSEIT, tbCashsegment, mlist, tnSinglestp, tnNewformat); });
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int tnFTcount = default(int);
+                int tnNSDLcount = default(int);
+                int tnNSEITcount = default(int);
+                Model.clsZipFile tcFTfilename = default(Model.clsZipFile);
+                Model.clsZipFile tcNSDLfilename = default(Model.clsZipFile);
+                Model.clsZipFile tcNSEITfilename = default(Model.clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateDayToDayClient().GetSTPClientDet(out tnFTcount, out tnNSDLcount, out tnNSEITcount, out tcFTfilename, out tcNSDLfilename, out tcNSEITfilename, tcCashsettlementfilter, tcExCashsettlementfilter, tcClientfilter, tdTransactiondate, tcFileformat, tnBatchno, tcExportforprovider, tcfilepathforFT, tcfilepathforNSDL, tcfilepathforNSEIT, tbCashsegment, mlist, tnSinglestp, tnNewformat);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetSTPClientDetCompleted != null) {
+                        this.GetSTPClientDetCompleted(this, new GetSTPClientDetCompletedEventArgs(new object[] {
+                                mResult, tnFTcount, tnNSDLcount, tnNSEITcount, tcFTfilename, tcNSDLfilename, tcNSEITfilename}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         
         public void GetBlockOmgeoAsync(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, int tnBlockfile, int tnMenuUniqueID, string tcCashsettlementfilter, object userState = null) {
-            Task.Factory.StartNew(delegate { base.Channel.GetBlockOmgeo(tcExchangecode, tcBooktypecode, tnSettlement, tdtrandate, tcExchangeOperation, tnBlockfile, tnMenuUniqueID, tcCashsettlementfilter); });
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string tcBlockOmgeo = default(string);
+                Model.clsZipFile vFileDetail = default(Model.clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateDayToDayClient().GetBlockOmgeo(out tcBlockOmgeo, out vFileDetail, tcExchangecode, tcBooktypecode, tnSettlement, tdtrandate, tcExchangeOperation, tnBlockfile, tnMenuUniqueID, tcCashsettlementfilter);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetBlockOmgeoCompleted != null) {
+                        this.GetBlockOmgeoCompleted(this, new GetBlockOmgeoCompletedEventArgs(new object[] {
+                                mResult, tcBlockOmgeo, vFileDetail}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         
         public void GetOmgeoBreakupAsync(string tcExchangecode, string tcBookType, string tcBooktypecode, int tnSettlement, System.DateTime TdTrandate, string tcFilename, object userState = null) {
@@ -72,12 +118,24 @@ namespace FenraTo.DayToDayProxy {
             Task.Factory.StartNew(delegate { base.Channel.getlookup(); });
         }
         
-        /// <summary>
-        /// The two dates, tdTransactiondate and tdJournaldate, are passed separately and never
-        /// compared here, so any rule linking them is up to the service.
-        /// </summary>
         public void GetSubScrpChargeAsync(System.DateTime tdTransactiondate, int tnDatasessionid, string tcFilepath, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcSpecialjv, string tcOffsetaccount, System.DateTime tdJournaldate, string tcSpecialbooktypecode, int tnSpecialvallan, string tcChargesfilter, object userState = null) {
-            Task.Factory.StartNew(delegate { base.Channel.GetSubScrpCharge(tdTransactiondate, tnDatasessionid, tcFilepath, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcSpecialjv, tcOffsetaccount, tdJournaldate, tcSpecialbooktypecode, tnSpecialvallan, tcChargesfilter); });
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string tcOutputfile = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateDayToDayClient().GetSubScrpCharge(out tcOutputfile, tdTransactiondate, tnDatasessionid, tcFilepath, tcSeriescode, tcSeriestag, tcExchcode, tcNarrationline1, tcNarrationline2, tcNarrationline3, tcNarrationline4, tcSpecialjv, tcOffsetaccount, tdJournaldate, tcSpecialbooktypecode, tnSpecialvallan, tcChargesfilter);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetSubScrpChargeCompleted != null) {
+                        this.GetSubScrpChargeCompleted(this, new GetSubScrpChargeCompletedEventArgs(new object[] {
+                                mResult, tcOutputfile}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         
         public void GetLiqLayoutDetailAsync(object userState = null) {

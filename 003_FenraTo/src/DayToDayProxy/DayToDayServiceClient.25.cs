@@ -33,23 +33,23 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        /// <summary>
-        /// This has twelve positional arguments, most of them strings, so a reordering would still
-        /// compile but send filters to the wrong slots. The two bools come last: include
-        /// brought-forward, then options at previous close.
-        /// </summary>
-        public void RefreshStrikePriceAsync(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, bool tlOptionsatprevclose, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate
-            {
-                try
-                {
-                    base.Channel.RefreshStrikePrice(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tcNotionalfilter, tlIncludebf, tlOptionsatprevclose);
+        public void RefreshStrikePriceAsync(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, bool tlOptionsatprevclose, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateDayToDayClient().RefreshStrikePrice(out RoleButton, tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tcNotionalfilter, tlIncludebf, tlOptionsatprevclose);
                 }
-                catch (System.Exception e)
-                {
-                    throw new System.ServiceModel.FaultException(e.Message);
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.RefreshStrikePriceCompleted != null) {
+                        this.RefreshStrikePriceCompleted(this, new RefreshStrikePriceCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         
@@ -219,18 +219,23 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        public void getPledgeChargesDetailAsync(object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate
-            {
-                try
-                {
-                    base.Channel.getPledgeChargesDetail();
+        public void getPledgeChargesDetailAsync(object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateDayToDayClient().getPledgeChargesDetail(out RoleButton);
                 }
-                catch (System.Exception e)
-                {
-                    throw new System.ServiceModel.FaultException(e.Message);
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getPledgeChargesDetailCompleted != null) {
+                        this.getPledgeChargesDetailCompleted(this, new getPledgeChargesDetailCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         
@@ -301,18 +306,28 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        public void getTurnoChargesRefundDetailsAsync(Model.getTurnChargesRefund TurnChargesRefund, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate
-            {
-                try
-                {
-                    base.Channel.getTurnoChargesRefundDetails(TurnChargesRefund);
+        public void getTurnoChargesRefundDetailsAsync(Model.getTurnChargesRefund TurnChargesRefund, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string tcOutputfile = default(string);
+                Model.clsZipFile SaveFile = default(Model.clsZipFile);
+                string jvSaveFileMsg = default(string);
+                string jvFileSave = default(string);
+                string dpFileSave = default(string);
+                string CsvFileName = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateDayToDayClient().getTurnoChargesRefundDetails(out tcOutputfile, out SaveFile, out jvSaveFileMsg, out jvFileSave, out dpFileSave, out CsvFileName, TurnChargesRefund);
                 }
-                catch (System.Exception e)
-                {
-                    throw new System.ServiceModel.FaultException(e.Message);
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getTurnoChargesRefundDetailsCompleted != null) {
+                        this.getTurnoChargesRefundDetailsCompleted(this, new getTurnoChargesRefundDetailsCompletedEventArgs(new object[] {
+                                mResult, tcOutputfile, SaveFile, jvSaveFileMsg, jvFileSave, dpFileSave, CsvFileName}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         
@@ -366,21 +381,27 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        /// <summary>
-        /// OptionCalled is forwarded as is; this method gives it no meaning.
-        /// </summary>
-        public void getClientAsync(string ClientCode, string BranchCode, string OptionCalled, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate
-            {
-                try
-                {
-                    base.Channel.getClient(ClientCode, BranchCode, OptionCalled);
+        public void getClientAsync(string ClientCode, string BranchCode, string OptionCalled, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string ClientExistMessage = default(string);
+                string TransDateCheck = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllDeliveryRequest(CurrentUserObj).getClient(out ClientExistMessage, out TransDateCheck, ClientCode, BranchCode, OptionCalled);
+                    else
+                        mResult = ServiceFactory.CreateDayToDayClient().getClient(out ClientExistMessage, out TransDateCheck, ClientCode, BranchCode, OptionCalled);
                 }
-                catch (System.Exception e)
-                {
-                    throw new System.ServiceModel.FaultException(e.Message);
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getClientCompleted != null) {
+                        this.getClientCompleted(this, new getClientCompletedEventArgs(new object[] {
+                                mResult, ClientExistMessage, TransDateCheck}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         
@@ -452,21 +473,26 @@ namespace FenraTo.DayToDayProxy
             });
         }
         
-        /// <summary>
-        /// Settlement is an int, while the other filters are strings.
-        /// </summary>
-        public void getInterMktShortAsync(string SettlementFilter, string Exchange, string BookType, int Settlement, object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate
-            {
-                try
-                {
-                    base.Channel.getInterMktShort(SettlementFilter, Exchange, BookType, Settlement);
+        public void getInterMktShortAsync(string SettlementFilter, string Exchange, string BookType, int Settlement, object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllShortageAllocation(CurrentUserObj).getInterMktShort(out RoleButton, SettlementFilter, Exchange, BookType, Settlement);
+                    else
+                        mResult = ServiceFactory.CreateDayToDayClient().getInterMktShort(out RoleButton, SettlementFilter, Exchange, BookType, Settlement);
                 }
-                catch (System.Exception e)
-                {
-                    throw new System.ServiceModel.FaultException(e.Message);
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getInterMktShortCompleted != null) {
+                        this.getInterMktShortCompleted(this, new getInterMktShortCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         

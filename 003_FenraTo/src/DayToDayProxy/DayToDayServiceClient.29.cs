@@ -73,23 +73,19 @@ namespace FenraTo.DayToDayProxy
         }
         
         public void getAutoDematTransModificationAsync(string tcDematsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcMethod, string tcTrantype, string tcDepository, string tcExcashsettlementfilter, string tchecklockstatus, object userState) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 Model.clsZipFile mResult = default(Model.clsZipFile);
-                System.Exception _Exception = default(System.Exception);
+                System.Exception _Exception = null;
                 try {
-                    DayToDayServiceClient service;
-                    if (this.TwoTier)
-                        mResult = new BLL.bllAutoDematModification(CurrentUserObj).getAutoDemattradesforedit(tcDematsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcMethod, tcTrantype, tcDepository, tcExcashsettlementfilter, tchecklockstatus);
-                    else {
-                        service = ServiceFactory.CreateDayToDayClient();
-                        mResult = service.GetAutoDematTransModification(tcDematsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcMethod, tcTrantype, tcDepository, tcExcashsettlementfilter, tchecklockstatus);
-                    }
+                    mResult = ServiceFactory.CreateDayToDayClient().GetAutoDematTransModification(tcDematsettlementfilter, tdStartdate, tdEnddate, tcClientfilter, tcScripfilter, tcMethod, tcTrantype, tcDepository, tcExcashsettlementfilter, tchecklockstatus);
                 }
-                catch (System.Exception e) { _Exception = e; }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(()=> {
-                    if ((this.getAutoDematTransModificationCompleted != null)) {
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getAutoDematTransModificationCompleted != null) {
                         this.getAutoDematTransModificationCompleted(this, new GetAutoDematTransModificationCompletedEventArgs(new object[] {
-                                        mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, userState));
                     }
                 }));
             });

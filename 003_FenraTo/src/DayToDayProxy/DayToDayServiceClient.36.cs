@@ -1,10 +1,7 @@
 namespace FenraTo.DayToDayProxy {
   public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<DayToDayService>, DayToDayService {
     public void getExportBonusallocAsync (string tcXmlfile, string tcExchcode, string tcBooktypecode, int tnSettlement, System.DateTime tdUpdate, string tcScripcode, string tcTranBooktypecode, System.DateTime tdTransactiondate, System.DateTime tdDematdate, string tcNewScripcode, string tcNewScripname, string tcNewIsincode, string strOption, double tnBonusRate, bool tblAllocatebyqty, bool tlPOAstock, bool tlOnlyPOA, string tcPOABooktypecode, System.DateTime tdEntrydate, int tnStartratio, int tnEndratio, int tnAvoidfraction, int tnOpenSettlement, System.DateTime tdPOADate, int tnFundedstock, string tcFundedstockExch, string tcFundedstockBooktype, int tnFundedstockVallan, object userState = null) {
-      if ((this.onBegingetExportBonusalloc == null)) {
-        this.onBegingetExportBonusalloc = new System.Threading.SendOrPostCallback(this.OngetExportBonusallocCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
+      {
         System.Action mAsynInvoke = delegate() {
           try {
             if (TwoTier) {
@@ -25,7 +22,7 @@ namespace FenraTo.DayToDayProxy {
               }));
             }
             else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
+              DayToDayServiceClient mObject = ServiceFactory.CreateDayToDayClient();
               System.Object mResult = mObject.getExportBonusalloc (tcXmlfile, tcExchcode, tcBooktypecode, tnSettlement, tdUpdate, 
                   tcScripcode, tcTranBooktypecode, tdTransactiondate, tdDematdate, tcNewScripcode, 
                   tcNewScripname, tcNewIsincode, strOption, tnBonusRate, tblAllocatebyqty, tlPOAstock, 
@@ -51,17 +48,12 @@ namespace FenraTo.DayToDayProxy {
           }));
             }
           };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
+          System.Threading.Tasks.Task.Factory.StartNew(mAsynInvoke);
       }
-      base.Channel.getExportBonusallocAsync(tcXmlfile, tcExchcode, tcBooktypecode, tnSettlement, tdUpdate, tcScripcode, tcTranBooktypecode, tdTransactiondate, tdDematdate, tcNewScripcode, tcNewScripname, tcNewIsincode, strOption, tnBonusRate, tblAllocatebyqty, tlPOAstock, tlOnlyPOA, tcPOABooktypecode, tdEntrydate, tnStartratio, tnEndratio, tnAvoidfraction, tnOpenSettlement, tdPOADate, tnFundedstock, tcFundedstockExch, tcFundedstockBooktype, tnFundedstockVallan, userState);
     }
     
     public void getdetforBonusallocAsync (System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcExchange, string tcBooktypecode, int tnSettlement, string tcscripcode, int tnStartratio, int tnEndration, System.DateTime tdUptodt, int tnAvoidfraction, string strOption, bool tlAllocatebyqty, bool tlPoastock, int tnPoolaccount, System.DateTime tdStartdate, System.DateTime tdEnddate, System.Collections.Generic.List<Model.ScripDataSC> mScriplist, bool tbOnlyPOA, int tnAngleselection, bool tlOnlyPool, object userState = null) {
-      if ((this.ongetdetforBonusalloc == null)) {
-        this.ongetdetforBonusalloc = new System.Threading.SendOrPostCallback(this.OngetdetforBonusallocCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
+      {
         System.Action mAsynInvoke = delegate() {
           try {
             if (TwoTier) {
@@ -79,7 +71,7 @@ namespace FenraTo.DayToDayProxy {
               }));
             }
             else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
+              DayToDayServiceClient mObject = ServiceFactory.CreateDayToDayClient();
               Model.clsZipFile mResult = mObject.getdetforBonusalloc (mList, tcExchange, tcBooktypecode, tnSettlement, tcscripcode, tnStartratio, 
                   tnEndration, tdUptodt, tnAvoidfraction, strOption, tlAllocatebyqty, tlPoastock, tnPoolaccount, 
                   tdStartdate, tdEnddate, mScriplist, tbOnlyPOA, tnAngleselection, tlOnlyPool);
@@ -102,17 +94,12 @@ namespace FenraTo.DayToDayProxy {
           }));
             }
           };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
+          System.Threading.Tasks.Task.Factory.StartNew(mAsynInvoke);
       }
-      base.Channel.getdetforBonusallocAsync (mList, tcExchange, tcBooktypecode, tnSettlement, tcscripcode, tnStartratio, tnEndration, tdUptodt, tnAvoidfraction, strOption, tlAllocatebyqty, tlPoastock, tnPoolaccount, tdStartdate, tdEnddate, mScriplist, tbOnlyPOA, tnAngleselection, tlOnlyPool, userState);
     }
     
     public void getLiquidbeesAsync (string tcXmlfilename, string tcExchange, string tcBooktypecode, int tnSettlement, string tcScripcode, System.DateTime tdUptodt, object userState = null) {
-      if ((this.ongetLiquidbees == null)) {
-        this.ongetLiquidbees = new System.Threading.SendOrPostCallback(this.OngetLiquidbeesCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
+      {
         System.Action mAsynInvoke = delegate() {
           try {
             if (TwoTier) {
@@ -129,7 +116,7 @@ namespace FenraTo.DayToDayProxy {
               }));
             }
             else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
+              DayToDayServiceClient mObject = ServiceFactory.CreateDayToDayClient();
               Model.clsZipFile mResult = mObject.getLiquidbees (tcXmlfilename, tcExchange, tcBooktypecode, tnSettlement, tcScripcode, 
                   tdUptodt);
             System.Exception _Exception = null;
@@ -151,17 +138,12 @@ namespace FenraTo.DayToDayProxy {
           }));
             }
           };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
+          System.Threading.Tasks.Task.Factory.StartNew(mAsynInvoke);
       }
-      base.Channel.getLiquidbeesAsync (tcXmlfilename, tcExchange, tcBooktypecode, tnSettlement, tcScripcode, tdUptodt, userState);
     }
     
     public void saveLiquidbeesAsync (string tcXmlfile, string tcExchcode, string tcBooktypecode, int tnSettlement, System.DateTime tdUpdate, string tcScripcode, string tcTranBooktypecode, object userState) {
-      if ((this.onBeginsaveLiquidbeesalloc == null)) {
-        this.onBeginsaveLiquidbeesalloc = new System.Threading.SendOrPostCallback(this.OnsaveLiquidbeesallocCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
+      {
         System.Action mAsynInvoke = delegate() {
           try {
             if (TwoTier) {
@@ -178,7 +160,7 @@ namespace FenraTo.DayToDayProxy {
               }));
             }
             else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
+              DayToDayServiceClient mObject = ServiceFactory.CreateDayToDayClient();
               System.Object mResult = mObject.saveliquidbeesalloc (tcXmlfile, tcExchcode, tcBooktypecode, tnSettlement, tdUpdate, 
                   tcScripcode, tcTranBooktypecode);
             System.Exception _Exception = null;
@@ -200,17 +182,12 @@ namespace FenraTo.DayToDayProxy {
           }));
             }
           };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
+          System.Threading.Tasks.Task.Factory.StartNew(mAsynInvoke);
       }
-      base.Channel.saveLiquidbeesAsync (tcXmlfile, tcExchcode, tcBooktypecode, tnSettlement, tdUpdate, tcScripcode, tcTranBooktypecode, userState);
     }
     
     public void checkisinAsync (string tcisincode, string tcClientcode, string tcScripcode, object userState = null) {
-      if ((this.oncheckisin == null)) {
-        this.oncheckisin = new System.Threading.SendOrPostCallback(this.OncheckisinCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
+      {
         System.Action mAsynInvoke = delegate() {
           try {
             if (TwoTier) {
@@ -226,7 +203,7 @@ namespace FenraTo.DayToDayProxy {
               }));
             }
             else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
+              DayToDayServiceClient mObject = ServiceFactory.CreateDayToDayClient();
               System.Object mResult = mObject.checkisin (tcisincode, tcClientcode, tcScripcode);
             System.Exception _Exception = null;
             ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
@@ -247,17 +224,12 @@ namespace FenraTo.DayToDayProxy {
           }));
             }
           };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
+          System.Threading.Tasks.Task.Factory.StartNew(mAsynInvoke);
       }
-      base.Channel.checkisinAsync (tcisincode, tcClientcode, tcScripcode, userState);
     }
     
     public void GetMasterdetforBonusallocAsync (object userState) {
-      if ((this.onGetMasterdetforBonusalloc == null)) {
-        this.onGetMasterdetforBonusalloc = new System.Threading.SendOrPostCallback(this.OnGetMasterdetforBonusallocCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
+      {
         System.Action mAsynInvoke = delegate() {
           try {
             if (TwoTier) {
@@ -273,7 +245,7 @@ namespace FenraTo.DayToDayProxy {
               }));
             }
             else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
+              DayToDayServiceClient mObject = ServiceFactory.CreateDayToDayClient();
               Model.clsZipFile mResult = mObject.getMasterdetforBonusalloc ();
             System.Exception _Exception = null;
             ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
@@ -294,17 +266,12 @@ namespace FenraTo.DayToDayProxy {
           }));
             }
           };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
+          System.Threading.Tasks.Task.Factory.StartNew(mAsynInvoke);
       }
-      base.Channel.GetMasterdetforBonusallocAsync (userState);
     }
     
     public void GetBankAccountAsync (string ClientCode, object userState = null) {
-      if ((this.onGetBankAccount == null)) {
-        this.onGetBankAccount = new System.Threading.SendOrPostCallback(this.OnGetBankAccountCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
+      {
         System.Action mAsynInvoke = delegate() {
           try {
             if (TwoTier) {
@@ -326,7 +293,7 @@ namespace FenraTo.DayToDayProxy {
               }));
             }
             else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
+              DayToDayServiceClient mObject = ServiceFactory.CreateDayToDayClient();
               string ClientName;
               string PanNo;
               string Branchcode;
@@ -353,17 +320,12 @@ namespace FenraTo.DayToDayProxy {
           }));
             }
           };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
+          System.Threading.Tasks.Task.Factory.StartNew(mAsynInvoke);
       }
-      base.Channel.GetBankAccountAsync (ClientCode, userState);
     }
     
     public void getImageAsync (string ClientCode, int token, object userState = null) {
-      if ((this.onGetImage == null)) {
-        this.onGetImage = new System.Threading.SendOrPostCallback(this.OnGetImageCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
+      {
         System.Action mAsynInvoke = delegate() {
           try {
             if (TwoTier) {
@@ -379,7 +341,7 @@ namespace FenraTo.DayToDayProxy {
               }));
             }
             else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
+              DayToDayServiceClient mObject = ServiceFactory.CreateDayToDayClient();
               Model.clsZipFile mResult = mObject.getImage (ClientCode, token);
             System.Exception _Exception = null;
             ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
@@ -400,17 +362,12 @@ namespace FenraTo.DayToDayProxy {
           }));
             }
           };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
+          System.Threading.Tasks.Task.Factory.StartNew(mAsynInvoke);
       }
-      base.Channel.getImageAsync (ClientCode, token, userState);
     }
     
     public void getColCashEquilanDetailsAsync (object userState = null) {
-      if ((this.onGetColCashEquilanDetails == null)) {
-        this.onGetColCashEquilanDetails = new System.Threading.SendOrPostCallback(this.OnGetColCashEquilanDetailsCompleted);
-      }
-      if (Database.bllDatabase.isLocalMachine) {
+      {
         System.Action mAsynInvoke = delegate() {
           try {
             if (TwoTier) {
@@ -426,7 +383,7 @@ namespace FenraTo.DayToDayProxy {
               }));
             }
             else {
-              DayToDayServiceClient mObject = Logics.ServiceFactory.CreateDayToDayClient();
+              DayToDayServiceClient mObject = ServiceFactory.CreateDayToDayClient();
               Model.clsZipFile mResult = mObject.getColCashEquilanDetails ();
             System.Exception _Exception = null;
             ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
@@ -447,10 +404,8 @@ namespace FenraTo.DayToDayProxy {
           }));
             }
           };
-          ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(mAsynInvoke);
-        return;
+          System.Threading.Tasks.Task.Factory.StartNew(mAsynInvoke);
       }
-      base.Channel.getColCashEquilanDetailsAsync (userState);
     }
   }
 }

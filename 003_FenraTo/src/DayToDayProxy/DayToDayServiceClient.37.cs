@@ -575,37 +575,45 @@ namespace FenraTo.DayToDayProxy {
             });
         }
 
-        /// <summary>
-        /// Convenience overload with a null userState.
-        /// </summary>
         public void getclientdefaulterAsync(System.DateTime dtTrDate) {
-            this.getclientdefaulterAsync(dtTrDate, null);
-        }
-
-        /// <summary>
-        /// Fetches clients for defaulter tagging as of dtTrDate. The event is
-        /// getclientdefaulterCompleted, but its args type is getClientdefaulterCompletedEventArgs.
-        /// </summary>
-        public void getclientdefaulterAsync(System.DateTime dtTrDate, object userState) {
-            System.Threading.Tasks.Task.Factory.StartNew(() => {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
-                Model.clsZipFile mResult = null;
                 try {
-                    if (this.TwoTier) {
-                        mResult = new BLL.BLLDefaulterTag(this.CurrentUserObj).getClientdefaulter(dtTrDate);
-                    }
-                    else {
-                        DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
-                        mResult = client.getClientdefaulter(dtTrDate);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.BLLDefaulterTag(CurrentUserObj).getClientdefaulter(dtTrDate);
+                    else
+                        mResult = ServiceFactory.CreateDayToDayClient().getClientdefaulter(dtTrDate);
                 }
-                catch (System.Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                    if ((this.getclientdefaulterCompleted != null)) {
+                    if (this.getclientdefaulterCompleted != null) {
                         this.getclientdefaulterCompleted(this, new getClientdefaulterCompletedEventArgs(new object[] {
-                                    mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
+        }
+
+        public void getclientdefaulterAsync(System.DateTime dtTrDate, object userState) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.BLLDefaulterTag(CurrentUserObj).getClientdefaulter(dtTrDate);
+                    else
+                        mResult = ServiceFactory.CreateDayToDayClient().getClientdefaulter(dtTrDate);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getclientdefaulterCompleted != null) {
+                        this.getclientdefaulterCompleted(this, new getClientdefaulterCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
                     }
                 }));
             });

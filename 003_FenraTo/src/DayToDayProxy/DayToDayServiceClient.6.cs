@@ -7,62 +7,23 @@ namespace FenraTo.DayToDayProxy {
         /// Each event is stored in its own private delegate field, so subscribers to one call's
         /// completion never see another call's notice.
         /// </summary>
-        public event System.EventHandler<MenuLevelCompletedEventArgs> MenuLevelCompleted {
-            add {
-                // Delegate += builds a new combined delegate. Adding the same handler twice means
-                // it runs twice per completion.
-                this.abdq += value;
-            }
-            remove {
-                // Delegate -= removes the last matching occurrence. Removing a handler that was
-                // never added, or null, leaves the list unchanged and does not throw.
-                this.abdq -= value;
-            }
-        }
+        public event System.EventHandler<MenuLevelCompletedEventArgs> MenuLevelCompleted;
         
         /// <summary>
         /// The field stays null until the first handler is added and returns to null when the last
         /// one is removed, so anything reading it must allow for null.
         /// </summary>
-        public event System.EventHandler<GetFirmMasterCompletedEventArgs> GetFirmMasterCompleted {
-            add {
-                this.abdr += value;
-            }
-            remove {
-                this.abdr -= value;
-            }
-        }
+        public event System.EventHandler<GetFirmMasterCompletedEventArgs> GetFirmMasterCompleted;
         
         /// <summary>
         /// The event name's casing is kept exactly as written, so subscribers must match it
         /// verbatim.
         /// </summary>
-        public event System.EventHandler<bentoclientDetailsCompletedEventArgs> bentoclientDetailsCompleted {
-            add {
-                this.abds += value;
-            }
-            remove {
-                this.abds -= value;
-            }
-        }
+        public event System.EventHandler<bentoclientDetailsCompletedEventArgs> bentoclientDetailsCompleted;
         
-        public event System.EventHandler<beneficiarytoclientCompletedEventArgs> beneficiarytoclientCompleted {
-            add {
-                this.abdt += value;
-            }
-            remove {
-                this.abdt -= value;
-            }
-        }
+        public event System.EventHandler<beneficiarytoclientCompletedEventArgs> beneficiarytoclientCompleted;
         
-        public event System.EventHandler<BentoClExpExclCompletedEventArgs> BentoClExpExclCompleted {
-            add {
-                this.abdu += value;
-            }
-            remove {
-                this.abdu -= value;
-            }
-        }
+        public event System.EventHandler<BentoClExpExclCompletedEventArgs> BentoClExpExclCompleted;
         
         public event System.EventHandler<bentoclimarginformulaCompletedEventArgs> bentoclimarginformulaCompleted;
         

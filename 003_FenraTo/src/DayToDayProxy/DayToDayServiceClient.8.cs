@@ -17,37 +17,16 @@ namespace FenraTo.DayToDayProxy {
         public event System.EventHandler<SaveDematShareEditionDetCompletedEventArgs> SaveDematShareEditionDetCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<GetDematshareCllstEditCompletedEventArgs> GetDematshareCllstEditCompleted {
-            add {
-                this.abfn += value;
-            }
-            remove {
-                this.abfn -= value;
-            }
-        }
+        public event System.EventHandler<GetDematshareCllstEditCompletedEventArgs> GetDematshareCllstEditCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<GetDematTransactionforeditCompletedEventArgs> GetDematTransactionforeditCompleted {
-            add {
-                this.abfo += value;
-            }
-            remove {
-                this.abfo -= value;
-            }
-        }
+        public event System.EventHandler<GetDematTransactionforeditCompletedEventArgs> GetDematTransactionforeditCompleted;
         
         /// <remarks/>
         public event System.EventHandler<AutoDematCllistCompletedEventArgs> AutoDematCllistCompleted;
         
         /// <remarks/>
-        public event System.EventHandler<GetAutoDematTransModificationCompletedEventArgs> GetAutoDematTransModificationCompleted {
-            add {
-                this.abfq += value;
-            }
-            remove {
-                this.abfq -= value;
-            }
-        }
+        public event System.EventHandler<GetAutoDematTransModificationCompletedEventArgs> GetAutoDematTransModificationCompleted;
         
         /// <remarks/>
         public event System.EventHandler<setClientradesforModiCompletedEventArgs> setClientradesforModiCompleted;

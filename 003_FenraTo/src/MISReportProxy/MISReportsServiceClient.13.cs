@@ -336,25 +336,44 @@ namespace FenraTo.MISReportProxy {
         
         public void SpanIntCalFillDetailsAsync(string tcOptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.SpanIntCalFillDetails(tcOptionType);
+                    mResult = ServiceFactory.CreateMISReportsClient().SpanIntCalFillDetails(tcOptionType, out RoleButton);
                 }
                 catch (System.Exception e) {
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SpanIntCalFillDetailsCompleted != null) {
+                        this.SpanIntCalFillDetailsCompleted(this, new SpanIntCalFillDetailsCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         
-        /// <summary>
-        /// The integer flags, such as tnCreditInterest, tnExcludefo, tnSetoff and tnIncludemargin,
-        /// are forwarded as raw ints. This class does not restrict their values.
-        /// </summary>
         public void ArbitrageinterestAsync(int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, int tnIncludemargin, string tcFirmFilter, string tcClientfilter, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string CsvFileName = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.Arbitrageinterest(tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tcFirmFilter, tcClientfilter);
+                    if (TwoTier)
+                        mResult = new BLL.bllArbitrageInterest(CurrentUserObj).Arbitrageinterest(out CsvFileName, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tcFirmFilter, tcClientfilter);
+                    else
+                        mResult = ServiceFactory.CreateMISReportsClient().Arbitrageinterest(out CsvFileName, tnCreditInterest, tdIntstartdate, tdIntenddate, tnExcludefo, tnSetoff, tcExchangecode, tnIncludemargin, tcFirmFilter, tcClientfilter);
                 }
                 catch (System.Exception e) {
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ArbitrageinterestCompleted != null) {
+                        this.ArbitrageinterestCompleted(this, new ArbitrageinterestCompletedEventArgs(new object[] {
+                                mResult, CsvFileName}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         
@@ -368,17 +387,27 @@ namespace FenraTo.MISReportProxy {
             });
         }
         
-        /// <summary>
-        /// A null RecordNum is forwarded as null. The service decides how that combines with
-        /// AllRecords.
-        /// </summary>
         public void GetClientRiskTemplateAsync(System.Nullable<int> RecordNum, bool AllRecords, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int count = default(int);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    base.Channel.GetClientRiskTemplate(RecordNum, AllRecords);
+                    if (TwoTier)
+                        mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).GetClientRiskTemplate(out count, RecordNum, AllRecords, out RoleButton);
+                    else
+                        mResult = ServiceFactory.CreateMISReportsClient().GetClientRiskTemplate(out count, RecordNum, AllRecords, out RoleButton);
                 }
                 catch (System.Exception e) {
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetClientRiskTemplateCompleted != null) {
+                        this.GetClientRiskTemplateCompleted(this, new GetClientRiskTemplateCompletedEventArgs(new object[] {
+                                mResult, count, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         

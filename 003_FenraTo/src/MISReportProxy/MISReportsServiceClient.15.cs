@@ -20,14 +20,24 @@ namespace FenraTo.MISReportProxy {
             return;
         }
         
-        /// <summary>
-        /// This call takes thirteen values. tcProductCode, tcProdDesc and tcExchangecode are
-        /// adjacent strings, and so are tcfilename, OptionType and tcReportOutput. Each group is
-        /// matched only by position.
-        /// </summary>
         public void DosBusinessVolumeAsync(int tnEntireexchange, int tnEntireProduct, string tcProductCode, string tcProdDesc, string tcExchangecode, int tnEntrireDate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, object userState = null) {
-            var t= Task.Factory.StartNew(() => DosBusinessVolume(tnEntireexchange, tnEntireProduct, tcProductCode, tcProdDesc, tcExchangecode, tnEntrireDate, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput));
-            return;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_OutputType = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().DosBusinessVolume(out p_OutputType, tnEntireexchange, tnEntireProduct, tcProductCode, tcProdDesc, tcExchangecode, tnEntrireDate, tdStartdate, tdEnddate, tnFileType, tncopies, tcfilename, OptionType, tcReportOutput);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.DosBusinessVolumeCompleted != null) {
+                        this.DosBusinessVolumeCompleted(this, new DosBusinessVolumeCompletedEventArgs(new object[] {
+                                mResult, p_OutputType}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         
         public void getAuditCollateralDetailsAsync(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, int tnCollType, object userState = null) {

@@ -4,116 +4,235 @@ using System.Windows;
 namespace FenraTo.MISReportProxy {
     public partial class MISReportsServiceClient : System.ServiceModel.ClientBase<FenraTo.MISReportProxy.MISReportsService>, FenraTo.MISReportProxy.MISReportsService {
 
-        /// <summary>
-        /// Starts the turnover-plus-brokerage work on a thread-pool task and returns at once. No
-        /// Task is returned, so the caller cannot await it or observe an exception thrown inside
-        /// the work.
-        /// </summary>
         public void getFirmTurnplusbrokAsync(int tnAngleselection, int tnEntireExchange, string tcExchangeCode, int tnEntireBookType, string tcBookTypeCode, int tnStartSettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, string tcFirmFilter, int tnEntireproduct, string tcProductfilter, int tnTurnonStrike, string tcOptionType, object userState = null) {
-            // A new default TaskFactory uses the default scheduler, so StartNew runs the delegate
-            // on the thread pool, not on the UI thread.
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                // The arguments are captured by the closure and passed through in order; userState
-                // is forwarded untouched so a completion handler can match it to this request.
-                this.getFirmTurnplusbrokWork(tnAngleselection, tnEntireExchange, tcExchangeCode, tnEntireBookType, tcBookTypeCode, tnStartSettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tcFirmFilter, tnEntireproduct, tcProductfilter, tnTurnonStrike, tcOptionType, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string tcXMLFileName = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().getFirmTurnplusbrok(out tcXMLFileName, tnAngleselection, tnEntireExchange, tcExchangeCode, tnEntireBookType, tcBookTypeCode, tnStartSettlement, tnEndSettlement, tdStartdate, tdEnddate, tnIgnorefirmnumber, tcFirmFilter, tnEntireproduct, tcProductfilter, tnTurnonStrike, tcOptionType);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getFirmTurnplusbrokCompleted != null) {
+                        this.getFirmTurnplusbrokCompleted(this, new getFirmTurnplusbrokCompletedEventArgs(new object[] {
+                                mResult, tcXMLFileName}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
-        /// <summary>
-        /// Same fire-and-forget pattern: the chart data work runs on a pool thread and nothing is
-        /// returned to wait on.
-        /// </summary>
         public void GetChartDataAsync(string vFileName, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.GetChartDataWork(vFileName, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<Model.getFirmTurnplusbrok> mResult = default(System.Collections.Generic.List<Model.getFirmTurnplusbrok>);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().GetChartData(vFileName);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetChartDataCompleted != null) {
+                        this.GetChartDataCompleted(this, new GetChartDataCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
-        /// <summary>
-        /// Takes only userState; the profile work runs on a pool thread.
-        /// </summary>
         public void getBrOprProfileBasicDtlsAsync(object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getBrOprProfileBasicDtlsWork(userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().getBrOprProfileBasicDtls();
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getBrOprProfileBasicDtlsCompleted != null) {
+                        this.getBrOprProfileBasicDtlsCompleted(this, new getBrOprProfileBasicDtlsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
         public void getBranchOptProfileAsync(string tcOperator, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getBranchOptProfileWork(tcOperator, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().getBranchOptProfile(out RoleButton, tcOperator);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getBranchOptProfileCompleted != null) {
+                        this.getBranchOptProfileCompleted(this, new getBranchOptProfileCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
-        /// <summary>
-        /// The parameter object is captured by reference, so changes the caller makes after this
-        /// returns may be seen by the background work.
-        /// </summary>
         public void BranchOptProfileUpdateAsync(Model.BranchOperatorProfileParam vBranchOperatorProfileParam, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.BranchOptProfileUpdateWork(vBranchOperatorProfileParam, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().BranchOptProfileUpdate(vBranchOperatorProfileParam);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.BranchOptProfileUpdateCompleted != null) {
+                        this.BranchOptProfileUpdateCompleted(this, new BranchOptProfileUpdateCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
         public void getITTurnoverReportAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOptionType, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getITTurnoverReportWork(tdStartdate, tdEnddate, tcOptionType, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().getITTurnoverReport(tdStartdate, tdEnddate, tcOptionType);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getITTurnoverReportCompleted != null) {
+                        this.getITTurnoverReportCompleted(this, new getITTurnoverReportCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
-        /// <summary>
-        /// Pool-thread start for the turnover output; every argument is forwarded unchanged.
-        /// </summary>
         public void DosITTurnoverAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tnCopies, string tcFilename, string tcOptionType, string tcReportOutput, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.DosITTurnoverWork(tdStartdate, tdEnddate, tnFileType, tnCopies, tcFilename, tcOptionType, tcReportOutput, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_OutputType = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().DosITTurnover(out p_OutputType, tdStartdate, tdEnddate, tnFileType, tnCopies, tcFilename, tcOptionType, tcReportOutput);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.DosITTurnoverCompleted != null) {
+                        this.DosITTurnoverCompleted(this, new DosITTurnoverCompletedEventArgs(new object[] {
+                                mResult, p_OutputType}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
         public void getChangePymtReqStatusAsync(System.DateTime tdStartdate, System.DateTime tdEnddate, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getChangePymtReqStatusWork(tdStartdate, tdEnddate, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().getChangePymtReqStatus(tdStartdate, tdEnddate);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getChangePymtReqStatusCompleted != null) {
+                        this.getChangePymtReqStatusCompleted(this, new getChangePymtReqStatusCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
-        /// <summary>
-        /// Both strings are forwarded as given; null or empty values are not checked here.
-        /// </summary>
         public void SaveChangePymtReqStatusAsync(string p_Str, string p_Error, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.SaveChangePymtReqStatusWork(p_Str, p_Error, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error_ = p_Error;
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().SaveChangePymtReqStatus(p_Str, ref p_Error_);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SaveChangePymtReqStatusCompleted != null) {
+                        this.SaveChangePymtReqStatusCompleted(this, new SaveChangePymtReqStatusCompletedEventArgs(new object[] {
+                                mResult, p_Error_}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
         public void getClientriskDataAsync(bool RecAddClient, int tnIgnoreswprovider, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getClientriskDataWork(RecAddClient, tnIgnoreswprovider, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().getClientriskData(RecAddClient, tnIgnoreswprovider);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getClientriskDataCompleted != null) {
+                        this.getClientriskDataCompleted(this, new getClientriskDataCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
         public void GetRMClientDetailsAsync(string tcStatus, string fileName, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.GetRMClientDetailsWork(tcStatus, fileName, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().GetRMClientDetails(tcStatus, fileName);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetRMClientDetailsCompleted != null) {
+                        this.GetRMClientDetailsCompleted(this, new GetRMClientDetailsCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
-        /// <summary>
-        /// Forwards the dormant suspension parameter object by reference to the pool-thread work.
-        /// </summary>
         public void getDormantSuspensionDetailAsync(Model.DormantSuspensionDetail DormantSuspansionParam, object userState = null) {
-            System.Threading.Tasks.TaskFactory taskFactory = new System.Threading.Tasks.TaskFactory();
-            taskFactory.StartNew(delegate() {
-                this.getDormantSuspensionDetailWork(DormantSuspansionParam, userState);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMISReportsClient().getDormantSuspensionDetail(DormantSuspansionParam);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getDormantSuspensionDetailCompleted != null) {
+                        this.getDormantSuspensionDetailCompleted(this, new getDormantSuspensionDetailCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 

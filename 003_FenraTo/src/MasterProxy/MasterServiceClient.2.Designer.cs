@@ -27,7 +27,22 @@ namespace FenraTo.MasterProxy {
         
         public void insertfilefetchAsync(double lnRecNo, string tcCalledfor, string CurrCRUDState, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.insertfilefetch(lnRecNo, tcCalledfor, CurrCRUDState);
+                string tcCalledFor = default(string);
+                System.Collections.Generic.List<string> Role = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().insertfilefetch(lnRecNo, tcCalledFor, out Role, CurrCRUDState);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.insertfilefetchCompleted != null) {
+                        this.insertfilefetchCompleted(this, new insertfilefetchCompletedEventArgs(new object[] {
+                                mResult, Role}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         
@@ -51,7 +66,22 @@ namespace FenraTo.MasterProxy {
         
         public void GetStateAccDetailsAsync(int? RecordNum, bool AllRecords, string tcOptionType, string tcOptionName, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.GetStateAccDetails(RecordNum, AllRecords, tcOptionType, tcOptionName);
+                int count = default(int);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().GetStateAccDetails(out count, out RoleButton, RecordNum, AllRecords, tcOptionType, tcOptionName);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetStateAccDetailsCompleted != null) {
+                        this.GetStateAccDetailsCompleted(this, new GetStateAccDetailsCompletedEventArgs(new object[] {
+                                mResult, count, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         
@@ -69,13 +99,41 @@ namespace FenraTo.MasterProxy {
         
         public void getContentBranchFamilyAsync(int? vRecordnumber, bool AllRecords, bool Combo, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.getContentBranchFamily(vRecordnumber, AllRecords, Combo);
+                int Count = default(int);
+                clsZipFile mResult = default(clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().getContentBranchFamily(vRecordnumber, AllRecords, Combo, out Count);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getContentBranchFamilyCompleted != null) {
+                        this.getContentBranchFamilyCompleted(this, new getContentBranchFamilyCompletedEventArgs(new object[] {
+                                mResult, Count}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         
         public void getrmscatlookupAsync(Model.rmscatlookup rmscat, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.getrmscatlookup(rmscat);
+                string RoleButton = default(string);
+                clsZipFile mResult = default(clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().getrmscatlookup(rmscat, out RoleButton);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getrmscatlookupCompleted != null) {
+                        this.getrmscatlookupCompleted(this, new getrmscatlookupCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         

@@ -31,25 +31,43 @@ namespace FenraTo.MasterProxy {
         }
 
         public void getSecurityNameAsync(string SecurityCode, object userState = null) {
-            MasterServiceClient.cwi cwiInstance = new MasterServiceClient.cwi();
-            cwiInstance.SecurityCode = SecurityCode;
-            cwiInstance.userState = userState;
-            cwiInstance.apbp = this;
-            System.Threading.Tasks.Task.Factory.StartNew(cwiInstance.apbq);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().getSecurityName(SecurityCode);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getSecurityNameCompleted != null) {
+                        this.getSecurityNameCompleted(this, new getSecurityNameCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
-        /// <summary>
-        /// This uses the same nullable RecordNum, AllRecords and tcCalledFor triple as
-        /// getPledgeeMasterAsync.
-        /// </summary>
         public void GetAMLLoadAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcCalledFor, object userState = null) {
-            MasterServiceClient.cwk cwkInstance = new MasterServiceClient.cwk();
-            cwkInstance.RecordNum = RecordNum;
-            cwkInstance.AllRecords = AllRecords;
-            cwkInstance.tcCalledFor = tcCalledFor;
-            cwkInstance.userState = userState;
-            cwkInstance.apbt = this;
-            System.Threading.Tasks.Task.Factory.StartNew(cwkInstance.apbu);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int count = default(int);
+                List<string> RoleButton = default(List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().GetAMLLoad(out count, out RoleButton, RecordNum, AllRecords, tcCalledFor);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetAMLLoadCompleted != null) {
+                        this.GetAMLLoadCompleted(this, new GetAMLLoadCompletedEventArgs(new object[] {
+                                mResult, count, RoleButton}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
     }
 }

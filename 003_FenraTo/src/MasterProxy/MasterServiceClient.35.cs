@@ -4,96 +4,306 @@ namespace FenraTo.MasterProxy {
     
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterProxy.MasterService>, MasterProxy.MasterService {
         
-        /// <summary>
-        /// Each method here only starts the remote call on a task from Task.Factory.StartNew and
-        /// returns at once. The method returns void and the task is not kept, so the caller never
-        /// sees the service's reply or when the call ends. The userState argument is accepted but
-        /// never passed on.
-        /// </summary>
         public void getProspClientDetailsAsync(object userState = null) {
-            // base.Channel is read inside the lambda, so the channel is fetched when the task
-            // runs, not when this method is called. Any exception from the channel or the service
-            // stays on the discarded task and never reaches the caller.
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getProspClientDetails()));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().getProspClientDetails(out RoleButton);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getProspClientDetailsCompleted != null) {
+                        this.getProspClientDetailsCompleted(this, new getProspClientDetailsCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
-        /// <summary>
-        /// The parameter object is captured by reference in the lambda. Changes the caller makes
-        /// after this returns, but before the task runs, are sent to the service.
-        /// </summary>
         public void ExProcProsClientMastAsync(Model.ProspClientMastParam vGetProcPrClientParam, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.ExProcProsClientMast(vGetProcPrClientParam, UserAction)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().ExProcProsClientMast(vGetProcPrClientParam, UserAction);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ExProcProsClientMastCompleted != null) {
+                        this.ExProcProsClientMastCompleted(this, new ExProcProsClientMastCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Calls started one after another are not ordered. A save and the read that follows it may
-        /// reach the service in either order.
-        /// </summary>
         public void getCategoryDetailsAsync(string Option, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getCategoryDetails(Option)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllCategoryMaster(CurrentUserObj).getCategoryDetails(out RoleButton, Option);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().getCategoryDetails(out RoleButton, Option);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getCategoryDetailsCompleted != null) {
+                        this.getCategoryDetailsCompleted(this, new getCategoryDetailsCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
         public void getDirectClientMasterDetailsAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.getDirectClientMasterDetails()));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllDirectClientMaster(CurrentUserObj).getDirectClientMasterDetails(out RoleButton);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().getDirectClientMasterDetails(out RoleButton);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getDirectClientMasterDetailsCompleted != null) {
+                        this.getDirectClientMasterDetailsCompleted(this, new getDirectClientMasterDetailsCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
-        /// <summary>
-        /// DPMainString is forwarded without change. An empty or null string reaches the service as
-        /// is.
-        /// </summary>
         public void GetDiectDPmasterAsync(string DPMainString, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetDiectDPmaster(DPMainString)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDiectDPmaster(DPMainString);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetDiectDPmaster(DPMainString);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetDiectDPmasterCompleted != null) {
+                        this.GetDiectDPmasterCompleted(this, new GetDiectDPmasterCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
         public void GetMainClientAsync(string ClientMainString, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetMainClient(ClientMainString)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().GetMainClient(ClientMainString);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetMainClientCompleted != null) {
+                        this.GetMainClientCompleted(this, new GetMainClientCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
         public void GetInstitutionalClientAsync(string ClientMainString, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetInstitutionalClient(ClientMainString)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().GetInstitutionalClient(ClientMainString);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetInstitutionalClientCompleted != null) {
+                        this.GetInstitutionalClientCompleted(this, new GetInstitutionalClientCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
         public void ExProcDirectClientMastAsync(Model.DirectClientMParam vGetProcsDirectclientParam, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.ExProcDirectClientMast(vGetProcsDirectclientParam, UserAction)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().ExProcDirectClientMast(vGetProcsDirectclientParam, UserAction);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.ExProcDirectClientMastCompleted != null) {
+                        this.ExProcDirectClientMastCompleted(this, new ExProcDirectClientMastCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
-        /// <summary>
-        /// This uses the same selection arguments as getEmailFaxAutomateGridAsync but without
-        /// tcMainstring and DosReport. The order still has to match this operation's own contract.
-        /// </summary>
         public void GetDosDirectClientMasterAsync(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetDosDirectClientMaster(tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_OutputType = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllDirectClientMaster(CurrentUserObj).GetDosDirectClientMaster(out p_OutputType, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetDosDirectClientMaster(out p_OutputType, tcfilename, ctxtAlphaSelFrom, ctxtAlphaSelTo, ctxtCompNamFrom, ctxtCompNamTo, UDSstr, tncopies, tnFileType, redAlpha, redRange, redUds, chkEntAcc, chkAlphaSel, tcFirmname);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetDosDirectClientMasterCompleted != null) {
+                        this.GetDosDirectClientMasterCompleted(this, new GetDosDirectClientMasterCompletedEventArgs(new object[] {
+                                mResult, p_OutputType}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
-        /// <summary>
-        /// vRecordnumber may be null and is passed straight through with the flags.
-        /// </summary>
         public void GetCommodityTurnOverViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetCommodityTurnOverView(vRecordnumber, AllRecords, SearchRecord, lcOownCode, tcOptionType)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int vCount = default(int);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllCommodityTurnOver(CurrentUserObj).GetCommodityTurnOverView(out vCount, out RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode, tcOptionType);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetCommodityTurnOverView(out vCount, out RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode, tcOptionType);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCommodityTurnOverViewCompleted != null) {
+                        this.GetCommodityTurnOverViewCompleted(this, new GetCommodityTurnOverViewCompletedEventArgs(new object[] {
+                                mResult, vCount, RoleButton}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
-        /// <summary>
-        /// p_Error is sent to the service as an input string. Any value the service produces for it
-        /// is not returned to the caller here.
-        /// </summary>
         public void GetCommodityTurnOverBrowseAsync(string tcMainstring, string tcSubstring, string tcOptionType, string p_Error, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetCommodityTurnOverBrowse(tcMainstring, tcSubstring, tcOptionType, p_Error)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error_ = p_Error;
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllCommodityTurnOver(CurrentUserObj).GetCommodityTurnOverBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error_);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetCommodityTurnOverBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error_);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCommodityTurnOverBrowseCompleted != null) {
+                        this.GetCommodityTurnOverBrowseCompleted(this, new GetCommodityTurnOverBrowseCompletedEventArgs(new object[] {
+                                mResult, p_Error_}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
         public void GetCommodityTurnOverExtraDetailAsync(object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetCommodityTurnOverExtraDetail()));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllCommodityTurnOver(CurrentUserObj).GetCommodityTurnOverExtraDetail();
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetCommodityTurnOverExtraDetail();
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCommodityTurnOverExtraDetailCompleted != null) {
+                        this.GetCommodityTurnOverExtraDetailCompleted(this, new GetCommodityTurnOverExtraDetailCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
-        /// <summary>
-        /// Despite the Get prefix, this sends UserAction with the parameter object, the same
-        /// pattern as the ExProc methods. As elsewhere, no result comes back.
-        /// </summary>
         public void GetCommodityTurnOverUpdateAsync(Model.CommodityTurnOverParam vCommodityTurnOverParam, string UserAction, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetCommodityTurnOverUpdate(vCommodityTurnOverParam, UserAction)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllCommodityTurnOver(CurrentUserObj).GetCommodityTurnOverUpdate(vCommodityTurnOverParam, UserAction);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetCommodityTurnOverUpdate(vCommodityTurnOverParam, UserAction);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCommodityTurnOverUpdateCompleted != null) {
+                        this.GetCommodityTurnOverUpdateCompleted(this, new GetCommodityTurnOverUpdateCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
         public void GetCommoditySpecificViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() => base.Channel.GetCommoditySpecificView(vRecordnumber, AllRecords, SearchRecord, lcOownCode)));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int vCount = default(int);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllCommoditySpecific(CurrentUserObj).GetCommoditySpecificView(out vCount, out RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetCommoditySpecificView(out vCount, out RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetCommoditySpecificViewCompleted != null) {
+                        this.GetCommoditySpecificViewCompleted(this, new GetCommoditySpecificViewCompletedEventArgs(new object[] {
+                                mResult, vCount, RoleButton}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
     }
 }

@@ -294,50 +294,28 @@ namespace FenraTo.MasterProxy
             this.GetDpMasterAsync(vRecordnumber, AllRecords, tcOptiontype, null);
         }
 
-        /// <summary>
-        /// vRecordnumber is nullable and AllRecords selects full or paged retrieval; both are
-        /// passed through unchanged. The result order is data, count, then role buttons, the same
-        /// as getClients.
-        /// </summary>
         public void GetDpMasterAsync(int? vRecordnumber, bool AllRecords, string tcOptiontype,
-        object userState = null)
-        {
-            System.Threading.Tasks.Task.Factory.StartNew(() =>
-            {
-                MasterServiceClient serviceClient;
-                Model.clsZipFile mResult = null;
-                // vCount stays 0 on failure, the same as TotalCount in getClients.
-                int vCount = 0;
+        object userState = null) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                int vCount = default(int);
+                List<string> RoleButton = default(List<string>);
+                clsZipFile mResult = default(clsZipFile);
                 System.Exception _Exception = null;
-                try
-                {
+                try {
                     if (TwoTier)
-                    {
-                        // The TwoTier method is named GetDpDetails, while the remote call is
-                        // GetDpMaster. Do not confuse it with getDpDetails further down, which
-                        // takes report arguments.
-                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpDetails(vRecordnumber,
-                        AllRecords, tcOptiontype, ref vCount, ref RoleButtonArrey);
-                        RoleButton = new global::System.Collections.Generic.List<string>(RoleButtonArrey);
-                    }
+                        mResult = new BLL.bllDpMaster(CurrentUserObj).GetDpMaster(out vCount, out RoleButton, vRecordnumber, AllRecords, tcOptiontype);
                     else
-                    {
-                        serviceClient = ServiceFactory.CreateMasterClient();
-                        mResult = serviceClient.GetDpMaster(out vCount, out RoleButton, vRecordnumber,
-                        AllRecords, tcOptiontype);
+                        mResult = ServiceFactory.CreateMasterClient().GetDpMaster(out vCount, out RoleButton, vRecordnumber, AllRecords, tcOptiontype);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetDpMasterCompleted != null) {
+                        this.GetDpMasterCompleted(this, new GetDpMasterCompletedEventArgs(new object[] {
+                                mResult, vCount, RoleButton}, _Exception, false, userState));
                     }
-                }
-                catch (System.Exception ex)
-                {
-                    _Exception = ex;
-                }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-                {
-                    if (GetDpMasterCompleted != null)
-                        GetDpMasterCompleted(this,
-                        new GetDpMasterCompletedEventArgs(new object[] { mResult, vCount, RoleButton },
-                        _Exception, false, userState));
-                }), new object[0]);
+                }));
             });
         }
 

@@ -246,40 +246,27 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
         public void GetSpecialTermsBrokDetailsAsync(string lcClientCode, string tcMainString, string tcSubString, string p_Error, object userState = null) {
-			System.Threading.Tasks.Task.Factory.StartNew(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				Model.clsZipFile mResult = null;
-				try
-				{
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSpecialTermsConditionBrokerage(CurrentUserObj).GetSpecialTermsBrokDetails(lcClientCode, tcMainString, tcSubString, out p_Error);
-					}
-					else
-					{
-						MasterProxy.MasterServiceClient lMasterProxy = null;
-
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-
-						mResult = lMasterProxy.GetSpecialTermsBrokDetails(lcClientCode, tcMainString, tcSubString, out p_Error);
-
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-				{
-					if ((this.GetSpecialTermsBrokDetailsCompleted != null))
-						this.GetSpecialTermsBrokDetailsCompleted(this, new GetSpecialTermsBrokDetailsCompletedEventArgs(new object[] {
-										mResult}, _Exception, false, userState));
-				}));
-			}));
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error_ = p_Error;
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllSpecialTermsConditionBrokerage(CurrentUserObj).GetSpecialTermsBrokDetails(lcClientCode, tcMainString, tcSubString, ref p_Error_);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetSpecialTermsBrokDetails(lcClientCode, tcMainString, tcSubString, ref p_Error_);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetSpecialTermsBrokDetailsCompleted != null) {
+                        this.GetSpecialTermsBrokDetailsCompleted(this, new GetSpecialTermsBrokDetailsCompletedEventArgs(new object[] {
+                                mResult, p_Error_}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
         private void OnGetSpecialTermsBrokDetailsCompleted(object state) {

@@ -1,282 +1,205 @@
 namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraTo.MasterProxy.MasterService>, FenraTo.MasterProxy.MasterService {
 
-        /// <summary>
-        /// Looks up exchange transaction details for the browse list. The browse text and option
-        /// type go to the business layer or service unchanged. Only the result reaches the event.
-        /// </summary>
         public void getBSETranBasicDtlsBrowseAsync(string tcMainstring, string tcSubstring, string tcOptionType, object userState) {
-            // Declared outside the worker so both paths can pass it by ref. It starts as an empty
-            // string.
-            string p_Error = string.Empty;
-            System.Threading.Tasks.Task.Run(() => {
-                System.Exception _Exception = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error = default(string);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if ((TwoTier)) {
-                        mResult = new BLL.bllOptionWriterBrokerage(this.CurrentUserObj).getBSETranBasicDtlsBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
-                    }
-                    else {
-                        MasterServiceClient client = ServiceFactory.CreateMasterClient();
-                        mResult = client.getBSETranBasicDtlsBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllOptionWriterBrokerage(CurrentUserObj).getBSETranBasicDtlsBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().getBSETranBasicDtlsBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
                 }
-                catch (System.Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                    if ((this._getBSETranBasicDtlsBrowseOperationCompleted != null)) {
-                        // Only the zip result is packed. On failure it is null and the exception
-                        // is set.
-                        this._getBSETranBasicDtlsBrowseOperationCompleted(this, new getBSETranBasicDtlsBrowseCompletedEventArgs(new object[] {
-                                    mResult}, _Exception, false, userState));
+                    if (this.getBSETranBasicDtlsBrowseCompleted != null) {
+                        this.getBSETranBasicDtlsBrowseCompleted(this, new getBSETranBasicDtlsBrowseCompletedEventArgs(new object[] {
+                                mResult, p_Error}, _Exception, false, userState));
                     }
                 }));
             });
         }
 
-        /// <summary>
-        /// Browse list for option writer brokerage. The event gets only the zip result.
-        /// </summary>
         public void GetOptionWriterBrokerageBrowseAsync(string tcMainstring, string tcSubstring, string tcOptionType, object userState) {
-            string p_Error = string.Empty;
-            System.Threading.Tasks.Task.Run(() => {
-                System.Exception _Exception = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error = default(string);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if ((TwoTier)) {
-                        mResult = new BLL.bllOptionWriterBrokerage(this.CurrentUserObj).GetOptionWriterBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
-                    }
-                    else {
-                        MasterServiceClient client = ServiceFactory.CreateMasterClient();
-                        // p_Error is passed by ref on both paths but is not included in the
-                        // completed event.
-                        mResult = client.GetOptionWriterBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllOptionWriterBrokerage(CurrentUserObj).GetOptionWriterBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetOptionWriterBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
                 }
-                catch (System.Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                    if ((this._GetOptionWriterBrokerageBrowseOperationCompleted != null)) {
-                        this._GetOptionWriterBrokerageBrowseOperationCompleted(this, new GetOptionWriterBrokerageBrowseCompletedEventArgs(new object[] {
-                                    mResult}, _Exception, false, userState));
+                    if (this.GetOptionWriterBrokerageBrowseCompleted != null) {
+                        this.GetOptionWriterBrokerageBrowseCompleted(this, new GetOptionWriterBrokerageBrowseCompletedEventArgs(new object[] {
+                                mResult, p_Error}, _Exception, false, userState));
                     }
                 }));
             });
         }
-        /// <summary>
-        /// Browse list for carry-forward brokerage. The event gets only the zip result.
-        /// </summary>
         public void GetCarryForwardBrokerageBrowseAsync(string tcMainstring, string tcSubstring, string tcOptionType, object userState) {
-            string p_Error = string.Empty;
-            System.Threading.Tasks.Task.Run(() => {
-                System.Exception _Exception = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error = default(string);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if ((TwoTier)) {
-                        mResult = new BLL.bllCarryForwardBrokerage(this.CurrentUserObj).GetCarryForwardBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
-                    }
-                    else {
-                        MasterServiceClient client = ServiceFactory.CreateMasterClient();
-                        mResult = client.GetCarryForwardBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllCarryForwardBrokerage(CurrentUserObj).GetCarryForwardBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetCarryForwardBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
                 }
-                catch (System.Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                    if ((this._GetCarryForwardBrokerageBrowseOperationCompleted != null)) {
-                        this._GetCarryForwardBrokerageBrowseOperationCompleted(this, new GetCarryForwardBrokerageBrowseCompletedEventArgs(new object[] {
-                                    mResult}, _Exception, false, userState));
+                    if (this.GetCarryForwardBrokerageBrowseCompleted != null) {
+                        this.GetCarryForwardBrokerageBrowseCompleted(this, new GetCarryForwardBrokerageBrowseCompletedEventArgs(new object[] {
+                                mResult, p_Error}, _Exception, false, userState));
                     }
                 }));
             });
         }
 
-        /// <summary>
-        /// Turnover brokerage view. It takes lcDevice and tcOptionType besides the paging inputs.
-        /// The event gets the result, count and buttons.
-        /// </summary>
         public void GetTurnoverBrokerageViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string tcOptionType, object userState = null) {
-            System.Threading.Tasks.Task.Run(() => {
-                System.Exception _Exception = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 int vCount = default(int);
+                List<string> RoleButton = default(List<string>);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if ((TwoTier)) {
-                        // The turnover business class takes lcDevice before tcOptionType. The
-                        // service call below uses the same relative order after its out
-                        // parameters.
-                        mResult = new BLL.bllTurnOverBrokerage(this.CurrentUserObj).GetTurnoverBrokerageView(vRecordnumber, AllRecords, ref vCount, SearchRecord, lcOownCode, lcDevice, tcOptionType, ref this.RoleButtonArrey);
-                        this.RoleButton = new System.Collections.Generic.List<string>(this.RoleButtonArrey);
-                    }
-                    else {
-                        MasterServiceClient client = ServiceFactory.CreateMasterClient();
-                        mResult = client.GetTurnoverBrokerageView(out vCount, out this.RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode, lcDevice, tcOptionType);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllTurnOverBrokerage(CurrentUserObj).GetTurnoverBrokerageView(out vCount, out RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode, lcDevice, tcOptionType);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetTurnoverBrokerageView(out vCount, out RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode, lcDevice, tcOptionType);
                 }
-                catch (System.Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                    if ((this._GetTurnoverBrokerageViewOperationCompleted != null)) {
-                        this._GetTurnoverBrokerageViewOperationCompleted(this, new GetTurnoverBrokerageViewCompletedEventArgs(new object[] {
-                                    mResult,
-                                    vCount,
-                                    this.RoleButton}, _Exception, false, userState));
+                    if (this.GetTurnoverBrokerageViewCompleted != null) {
+                        this.GetTurnoverBrokerageViewCompleted(this, new GetTurnoverBrokerageViewCompletedEventArgs(new object[] {
+                                mResult, vCount, RoleButton}, _Exception, false, userState));
                     }
                 }));
             });
         }
-        /// <summary>
-        /// Turnover browse list. tcOptionSelected is an extra filter here that the other browse
-        /// methods do not take.
-        /// </summary>
         public void GetTurnOverBrokerageBrowseAsync(string tcMainstring, string tcSubstring, string tcOptionType, string tcOptionSelected, object userState) {
-            string p_Error = string.Empty;
-            System.Threading.Tasks.Task.Run(() => {
-                System.Exception _Exception = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error = default(string);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if ((TwoTier)) {
-                        mResult = new BLL.bllTurnOverBrokerage(this.CurrentUserObj).GetTurnOverBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, tcOptionSelected, ref p_Error);
-                    }
-                    else {
-                        MasterServiceClient client = ServiceFactory.CreateMasterClient();
-                        mResult = client.GetTurnOverBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, tcOptionSelected, ref p_Error);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllTurnOverBrokerage(CurrentUserObj).GetTurnOverBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, tcOptionSelected, ref p_Error);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetTurnOverBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, tcOptionSelected, ref p_Error);
                 }
-                catch (System.Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                    if ((this._GetTurnOverBrokerageBrowseOperationCompleted != null)) {
-                        this._GetTurnOverBrokerageBrowseOperationCompleted(this, new GetTurnOverBrokerageBrowseCompletedEventArgs(new object[] {
-                                    mResult}, _Exception, false, userState));
+                    if (this.GetTurnOverBrokerageBrowseCompleted != null) {
+                        this.GetTurnOverBrokerageBrowseCompleted(this, new GetTurnOverBrokerageBrowseCompletedEventArgs(new object[] {
+                                mResult, p_Error}, _Exception, false, userState));
                     }
                 }));
             });
         }
-        /// <summary>
-        /// Saves a turnover brokerage record. tcOptionType is sent along with UserAction, and the
-        /// returned string goes to the event.
-        /// </summary>
         public void GetTurnOverBrokerageUpdateAsync(Model.TurnOverBrokerageMasterParam vTurnOverBrokerageMasterParam, string UserAction, string tcOptionType, object userState = null) {
-            System.Threading.Tasks.Task.Run(() => {
-                System.Exception _Exception = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 string mResult = default(string);
+                System.Exception _Exception = null;
                 try {
-                    if ((TwoTier)) {
-                        mResult = new BLL.bllTurnOverBrokerage(this.CurrentUserObj).GetTurnOverBrokerageUpdate(vTurnOverBrokerageMasterParam, UserAction, tcOptionType);
-                    }
-                    else {
-                        MasterServiceClient client = ServiceFactory.CreateMasterClient();
-                        mResult = client.GetTurnOverBrokerageUpdate(vTurnOverBrokerageMasterParam, UserAction, tcOptionType);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllTurnOverBrokerage(CurrentUserObj).GetTurnOverBrokerageUpdate(vTurnOverBrokerageMasterParam, UserAction, tcOptionType);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetTurnOverBrokerageUpdate(vTurnOverBrokerageMasterParam, UserAction, tcOptionType);
                 }
-                catch (System.Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                    if ((this._GetTurnOverBrokerageUpdateOperationCompleted != null)) {
-                        this._GetTurnOverBrokerageUpdateOperationCompleted(this, new GetTurnOverBrokerageUpdateCompletedEventArgs(new object[] {
-                                    mResult}, _Exception, false, userState));
+                    if (this.GetTurnOverBrokerageUpdateCompleted != null) {
+                        this.GetTurnOverBrokerageUpdateCompleted(this, new GetTurnOverBrokerageUpdateCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
                     }
                 }));
             });
         }
 
-        /// <summary>
-        /// Builds the turnover brokerage report output. tcOptionType is the last input. The event
-        /// gets the zip result and the output type.
-        /// </summary>
         public void GetDosTurnOverBrokerageAsync(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, object userState = null) {
-            System.Threading.Tasks.Task.Run(() => {
-                System.Exception _Exception = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_OutputType = default(string);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
-                string p_OutputType = string.Empty;
+                System.Exception _Exception = null;
                 try {
-                    if ((TwoTier)) {
-                        mResult = new BLL.bllTurnOverBrokerage(this.CurrentUserObj).GetDosTurnOverBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType, ref p_OutputType);
-                    }
-                    else {
-                        MasterServiceClient client = ServiceFactory.CreateMasterClient();
-                        mResult = client.GetDosTurnOverBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllTurnOverBrokerage(CurrentUserObj).GetDosTurnOverBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetDosTurnOverBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType);
                 }
-                catch (System.Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                    if ((this._GetDosTurnOverBrokerageOperationCompleted != null)) {
-                        this._GetDosTurnOverBrokerageOperationCompleted(this, new GetDosTurnOverBrokerageCompletedEventArgs(new object[] {
-                                    mResult,
-                                    p_OutputType}, _Exception, false, userState));
+                    if (this.GetDosTurnOverBrokerageCompleted != null) {
+                        this.GetDosTurnOverBrokerageCompleted(this, new GetDosTurnOverBrokerageCompletedEventArgs(new object[] {
+                                mResult, p_OutputType}, _Exception, false, userState));
                     }
                 }));
             });
         }
 
-        /// <summary>
-        /// Client-scrip brokerage view. It is filtered by lcOownCode, lcScripCode and tcOptionType.
-        /// The event gets the result, count and buttons.
-        /// </summary>
         public void GetClientScripBrokerageViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcScripCode, string tcOptionType, object userState = null) {
-            System.Threading.Tasks.Task.Run(() => {
-                System.Exception _Exception = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 int vCount = default(int);
+                List<string> RoleButton = default(List<string>);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if ((TwoTier)) {
-                        // The local business method is named GetClientScripView, while the service
-                        // method is GetClientScripBrokerageView. Both return the same three
-                        // values.
-                        mResult = new BLL.bllClientScripBrokerage(this.CurrentUserObj).GetClientScripView(vRecordnumber, AllRecords, ref vCount, SearchRecord, lcOownCode, lcScripCode, tcOptionType, ref this.RoleButtonArrey);
-                        this.RoleButton = new System.Collections.Generic.List<string>(this.RoleButtonArrey);
-                    }
-                    else {
-                        MasterServiceClient client = ServiceFactory.CreateMasterClient();
-                        mResult = client.GetClientScripBrokerageView(out vCount, out this.RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode, lcScripCode, tcOptionType);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllClientScripBrokerage(CurrentUserObj).GetClientScripBrokerageView(out vCount, out RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode, lcScripCode, tcOptionType);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetClientScripBrokerageView(out vCount, out RoleButton, vRecordnumber, AllRecords, SearchRecord, lcOownCode, lcScripCode, tcOptionType);
                 }
-                catch (System.Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                    if ((this._GetClientScripBrokerageViewOperationCompleted != null)) {
-                        this._GetClientScripBrokerageViewOperationCompleted(this, new GetClientScripBrokerageViewCompletedEventArgs(new object[] {
-                                    mResult,
-                                    vCount,
-                                    this.RoleButton}, _Exception, false, userState));
+                    if (this.GetClientScripBrokerageViewCompleted != null) {
+                        this.GetClientScripBrokerageViewCompleted(this, new GetClientScripBrokerageViewCompletedEventArgs(new object[] {
+                                mResult, vCount, RoleButton}, _Exception, false, userState));
                     }
                 }));
             });
         }
-        /// <summary>
-        /// Client-scrip brokerage browse list. The event gets only the zip result.
-        /// </summary>
         public void GetClientScripBrokerageBrowseAsync(string tcMainstring, string tcSubstring, string tcOptionType, object userState) {
-            string p_Error = string.Empty;
-            System.Threading.Tasks.Task.Run(() => {
-                System.Exception _Exception = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string p_Error = default(string);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if ((TwoTier)) {
-                        mResult = new BLL.bllClientScripBrokerage(this.CurrentUserObj).GetClientScripBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
-                    }
-                    else {
-                        MasterServiceClient client = ServiceFactory.CreateMasterClient();
-                        mResult = client.GetClientScripBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllClientScripBrokerage(CurrentUserObj).GetClientScripBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().GetClientScripBrokerageBrowse(tcMainstring, tcSubstring, tcOptionType, ref p_Error);
                 }
-                catch (System.Exception ex) {
-                    _Exception = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                    if ((this._GetClientScripBrokerageBrowseOperationCompleted != null)) {
-                        this._GetClientScripBrokerageBrowseOperationCompleted(this, new GetClientScripBrokerageBrowseCompletedEventArgs(new object[] {
-                                    mResult}, _Exception, false, userState));
+                    if (this.GetClientScripBrokerageBrowseCompleted != null) {
+                        this.GetClientScripBrokerageBrowseCompleted(this, new GetClientScripBrokerageBrowseCompletedEventArgs(new object[] {
+                                mResult, p_Error}, _Exception, false, userState));
                     }
                 }));
             });

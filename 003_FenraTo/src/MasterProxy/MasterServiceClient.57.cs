@@ -495,31 +495,23 @@ namespace FenraTo.MasterProxy {
         }
 
         public void GetExchangeMasterDetailAsync(Model.getExchangeMast vExchParam, string UserAction, object userState = null) {
-            MasterServiceClient ser = (MasterServiceClient)this;
-            System.Threading.Tasks.Task.Run(() =>
-            {
-                Exception _Exception = null;
-                object mResult = null;
-                try
-                {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string mResult = default(string);
+                System.Exception _Exception = null;
+                try {
                     if (TwoTier)
-                    {
-                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).GetExchangeDetails(vExchParam, UserAction);
-                    }
+                        mResult = new BLL.bllExchangeMaster(CurrentUserObj).GetExchangeMasterDetail(vExchParam, UserAction);
                     else
-                    {
-                        MasterServiceClient svc = ServiceFactory.CreateMasterClient();
-                        mResult = svc.GetExchangeMasterDetail(vExchParam, UserAction);
+                        mResult = ServiceFactory.CreateMasterClient().GetExchangeMasterDetail(vExchParam, UserAction);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetExchangeMasterDetailCompleted != null) {
+                        this.GetExchangeMasterDetailCompleted(this, new GetExchangeMasterDetailCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
                     }
-                }
-                catch (System.Exception exError)
-                {
-                    _Exception = exError;
-                }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() =>
-                {
-                    if (ser.GetExchangeMasterDetailCompleted != null)
-                        ser.GetExchangeMasterDetailCompleted(ser, new GetExchangeMasterDetailCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
                 }));
             });
         }

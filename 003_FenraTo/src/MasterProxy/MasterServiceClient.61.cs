@@ -139,74 +139,48 @@ namespace FenraTo.MasterProxy {
             });
         }
         public void getRegionalDetailsAsync() {
-            System.Threading.ThreadPool.QueueUserWorkItem(delegate (object state) {
-                clsZipFile _RegionalDetails = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        // Local path: the business layer fills the shared RoleButtonArrey by
-                        // reference, and the next line copies it into RoleButton. The two lines
-                        // must stay in this order so that RoleButton reflects the array this call
-                        // just produced.
-                        _RegionalDetails = new BLL.bllRegionalMaster(this.CurrentUserObj).getRegionalDetails(ref this.RoleButtonArrey);
-                        // A fresh list is built on every call, so a list handed to an earlier
-                        // completion handler is not changed by this assignment. If RoleButtonArrey
-                        // comes back null, the List constructor throws, and the exception is
-                        // reported through the Completed event.
-                        this.RoleButton = new List<string>(this.RoleButtonArrey);
-                    }
-                    else {
-                        var serviceClient = ServiceFactory.CreateMasterClient();
-                        // Remote path: RoleButton is filled through an out argument on the worker
-                        // thread, and the completion callback reads this.RoleButton later on the
-                        // dispatcher thread. A second overlapping call can overwrite it before the
-                        // first callback runs, so the event can carry the newer list.
-                        _RegionalDetails = serviceClient.getRegionalDetails(out this.RoleButton);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllRegionalMaster(CurrentUserObj).getRegionalDetails(out RoleButton);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().getRegionalDetails(out RoleButton);
                 }
-                catch (System.Exception _Exception1) {
-                    _Exception = _Exception1;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(
-                    () => {
-                        if (((object)(this.getRegionalDetailsCompleted)) != null) {
-                            this.getRegionalDetailsCompleted(this, new getRegionalDetailsCompletedEventArgs(new object[] {
-                                _RegionalDetails,
-                                this.RoleButton}, _Exception, false, state));
-                        }}));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getRegionalDetailsCompleted != null) {
+                        this.getRegionalDetailsCompleted(this, new getRegionalDetailsCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
 
         public void GetZonalCodeAsync() {
-            System.Threading.ThreadPool.QueueUserWorkItem(delegate (object state) {
-                clsZipFile _ZonalCode = null;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
-                    if (this.TwoTier) {
-                        // This is the same shared-field pattern as getRegionalDetailsAsync:
-                        // RoleButtonArrey and RoleButton are instance fields. Overlapping zonal
-                        // and regional calls write to the same two fields, so whichever finishes
-                        // last decides what both callbacks read.
-                        _ZonalCode = new BLL.bllRegionalMaster(this.CurrentUserObj).getZonalCode(ref this.RoleButtonArrey);
-                        this.RoleButton = new List<string>(this.RoleButtonArrey);
-                    }
-                    else {
-                        var serviceClient = ServiceFactory.CreateMasterClient();
-                        // The out argument writes straight into the RoleButton field. It is not
-                        // written into a local variable that the callback then captures.
-                        _ZonalCode = serviceClient.getZonalCode(out this.RoleButton);
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllRegionalMaster(CurrentUserObj).getZonalCode(out RoleButton);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().getZonalCode(out RoleButton);
                 }
-                catch (System.Exception _Exception1) {
-                    _Exception = _Exception1;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
-                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(
-                    () => {
-                        if (((object)(this.GetZonalCodeCompleted)) != null) {
-                            this.GetZonalCodeCompleted(this, new GetZonalCodeCompletedEventArgs(new object[] {
-                                _ZonalCode,
-                                this.RoleButton}, _Exception, false, state));
-                        }}));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.GetZonalCodeCompleted != null) {
+                        this.GetZonalCodeCompleted(this, new GetZonalCodeCompletedEventArgs(new object[] {
+                                mResult, RoleButton}, _Exception, false, userState));
+                    }
+                }));
             });
         }
         /// <summary>

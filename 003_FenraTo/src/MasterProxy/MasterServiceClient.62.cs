@@ -13,30 +13,25 @@ namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterProxy.MasterService>, MasterProxy.MasterService {
         
         public void getScripexbooktypeAsync(string tcCode, string tnMarket, string tcScripcode, object userState) {
-            Model.clsZipFile mResult = null;
-            Exception _Exception = null;
-            try {
-                if (TwoTier) {
-                    BLL.bllCompBookTyp lobjCompBookTyp = new BLL.bllCompBookTyp(CurrentUserObj);
-                    mResult = lobjCompBookTyp.getScripexbooktype(tcCode, tnMarket, tcScripcode);
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    if (TwoTier)
+                        mResult = new BLL.bllCompBookTyp(CurrentUserObj).getScripexbooktype(tcScripcode);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().getScripexbooktype(tcScripcode);
                 }
-                else {
-                    MasterServiceClient Proxymaster = ServiceFactory.CreateMasterClient();
-                    mResult = Proxymaster.getScripexbooktype(tcCode, tnMarket, tcScripcode);
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
-
-            }
-            catch (Exception e) {
-                _Exception = e;
-            }
-
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                if ((this.getScripexbooktypeCompleted != null)) {
-                    object[] args = new object[] {
-                        mResult};
-                    this.getScripexbooktypeCompleted(this, new getScripexbooktypeCompletedEventArgs(args, _Exception, false, userState));
-                }
-            }));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getScripexbooktypeCompleted != null) {
+                        this.getScripexbooktypeCompleted(this, new getScripexbooktypeCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
 

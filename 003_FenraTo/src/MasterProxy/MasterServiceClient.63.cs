@@ -1,44 +1,27 @@
 namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient {
-        /// <summary>
-        /// Runs a search of the account table and raises SearchAccountTableCompleted with the
-        /// result. The outer BeginInvoke queues the work on the UI dispatcher, so the lookup itself
-        /// runs on the UI thread when the dispatcher reaches it, not on a worker thread. The call
-        /// returns before any work is done.
-        /// </summary>
         public void SearchAccountTableAsync(object userState) {
-            System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
-                MasterServiceClient client;
-                System.Exception error = null;
-                Model.clsZipFile retd = null;
-                // TwoTier selects the path: true calls the business layer in process with
-                // CurrentUserObj, false goes through a new service client from ServiceFactory.
-                // Both paths must return the same type, because the completion arguments wrap
-                // whichever one ran.
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string lcSearchstring = default(string);
+                string lcSubString = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
                 try {
-                    if (TwoTier) {
-                        var objComservice = new BLL.bllCodeChange(CurrentUserObj);
-                        retd = objComservice.SearchAccount();
-                    }
-                    else {
-                        client = ServiceFactory.CreateMasterClient();
-                        retd = client.SearchAccountTable();
-                    }
+                    if (TwoTier)
+                        mResult = new BLL.bllCodeChange(CurrentUserObj).SearchAccountTable(lcSearchstring, lcSubString);
+                    else
+                        mResult = ServiceFactory.CreateMasterClient().SearchAccountTable(lcSearchstring, lcSubString);
                 }
-                catch (System.Exception ex) {
-                    error = ex;
+                catch (System.Exception e) {
+                    _Exception = e;
                 }
-                // Completion is queued as a second dispatcher item rather than raised inline.
-                // Handlers therefore run after the current item ends and after any work already
-                // queued ahead of it.
-                System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Delegate)new System.Action(delegate() {
-                    // The handler list is read when the completion item runs. A handler attached
-                    // after the call but before that point still receives the result. With no
-                    // handler, the result and any error are dropped.
-                    if (this.SearchAccountTableCompleted != null)
-                        this.SearchAccountTableCompleted(this, new SearchAccountTableCompletedEventArgs(new object[] { retd }, error, false, userState));
-                }), new object[] {});
-            }), new object[] {});
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.SearchAccountTableCompleted != null) {
+                        this.SearchAccountTableCompleted(this, new SearchAccountTableCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
 
         /// <summary>

@@ -17,45 +17,26 @@ namespace FenraTo.MasterProxy
             this.getcommodityDetAsync(null);
         }
 
-        /// <summary>
-        /// This method does not check TwoTier. It always calls through this client's own Channel,
-        /// unlike the other operations here, which pick between the business layer and a fresh
-        /// service client.
-        /// </summary>
-        public void getcommodityDetAsync(object userState)
-        {
-            // Stays null if the call throws, so handlers must check Error before reading the
-            // result.
-            clsZipFile _Result = default(clsZipFile);
-
-            Exception _Exception = null;
-
-            // The call runs synchronously on the caller's thread, and only the completion is
-            // posted to the dispatcher. Called from the UI thread, it blocks the UI until the
-            // service answers.
-            try
-            {
-                _Result = this.Channel.getcommodityDet();
-            }
-
-            catch (Exception ex)
-            {
-                // The exception is captured rather than rethrown, so failures reach callers only
-                // through the Error property of the event args.
-                _Exception = ex;
-            }
-            // BeginInvoke queues the handler and returns at once, so the event fires after this
-            // method has returned. Application.Current must be non-null here, or this line throws
-            // outside the try block.
-            Application.Current.Dispatcher.BeginInvoke(new Action(() =>
-            {
-                // The null check runs when the dispatcher executes the lambda, not when the call
-                // finished. A handler added or removed in between is therefore honoured.
-                if (this.getcommodityDetCompleted != null)
-                    this.getcommodityDetCompleted(this, new getcommodityDetCompletedEventArgs(new object[] { _Result }, _Exception, false, userState));
-            }));
-
-
+        public void getcommodityDetAsync(object userState) {
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                string tcExch = default(string);
+                string tcState = default(string);
+                string tcSearchCode = default(string);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMasterClient().getcommodityDet(tcExch, tcState, tcSearchCode);
+                }
+                catch (System.Exception e) {
+                    _Exception = e;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.getcommodityDetCompleted != null) {
+                        this.getcommodityDetCompleted(this, new getcommodityDetCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
+                    }
+                }));
+            });
         }
         /// <summary>
         /// Overload with no user state; forwards null.

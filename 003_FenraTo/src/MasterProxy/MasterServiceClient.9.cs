@@ -69,59 +69,26 @@ namespace FenraTo.MasterProxy {
         
         public event System.EventHandler<GetBrowseExchangeDetailsCompletedEventArgs> GetBrowseExchangeDetailsCompleted;
         
-        public event System.EventHandler<getDerivativeDosFileCompletedEventArgs> getDerivativeDosFileCompleted {
-            add { CombineCompletedHandler(ref acbw, value); }
-            remove { RemoveCompletedHandler(ref acbw, value); }
-        }
+        public event System.EventHandler<getDerivativeDosFileCompletedEventArgs> getDerivativeDosFileCompleted;
         
-        public event System.EventHandler<getDerivativeSearchCompletedEventArgs> getDerivativeSearchCompleted {
-            add { CombineCompletedHandler(ref acbx, value); }
-            remove { RemoveCompletedHandler(ref acbx, value); }
-        }
+        public event System.EventHandler<getDerivativeSearchCompletedEventArgs> getDerivativeSearchCompleted;
         
-        public event System.EventHandler<getInstrumentCompletedEventArgs> getInstrumentCompleted {
-            add { CombineCompletedHandler(ref acby, value); }
-            remove { RemoveCompletedHandler(ref acby, value); }
-        }
+        public event System.EventHandler<getInstrumentCompletedEventArgs> getInstrumentCompleted;
         
-        public event System.EventHandler<GetBankMasterLoadCompletedEventArgs> GetBankMasterLoadCompleted {
-            add { CombineCompletedHandler(ref acbz, value); }
-            remove { RemoveCompletedHandler(ref acbz, value); }
-        }
+        public event System.EventHandler<GetBankMasterLoadCompletedEventArgs> GetBankMasterLoadCompleted;
         
-        public event System.EventHandler<SetBankMasterCompletedEventArgs> SetBankMasterCompleted {
-            add { CombineCompletedHandler(ref acca, value); }
-            remove { RemoveCompletedHandler(ref acca, value); }
-        }
+        public event System.EventHandler<SetBankMasterCompletedEventArgs> SetBankMasterCompleted;
         
-        public event System.EventHandler<getBankSearchCompletedEventArgs> getBankSearchCompleted {
-            add { CombineCompletedHandler(ref accb, value); }
-            remove { RemoveCompletedHandler(ref accb, value); }
-        }
+        public event System.EventHandler<getBankSearchCompletedEventArgs> getBankSearchCompleted;
         
-        public event System.EventHandler<GetRTGSBankMasterCompletedEventArgs> GetRTGSBankMasterCompleted {
-            add { CombineCompletedHandler(ref accc, value); }
-            remove { RemoveCompletedHandler(ref accc, value); }
-        }
+        public event System.EventHandler<GetRTGSBankMasterCompletedEventArgs> GetRTGSBankMasterCompleted;
         
-        public event System.EventHandler<SetRTGSBankMasterCompletedEventArgs> SetRTGSBankMasterCompleted {
-            add { CombineCompletedHandler(ref accd, value); }
-            remove { RemoveCompletedHandler(ref accd, value); }
-        }
+        public event System.EventHandler<SetRTGSBankMasterCompletedEventArgs> SetRTGSBankMasterCompleted;
         
-        public event System.EventHandler<getRTGSBankDosFileCompletedEventArgs> getRTGSBankDosFileCompleted {
-            add { CombineCompletedHandler(ref acce, value); }
-            remove { RemoveCompletedHandler(ref acce, value); }
-        }
+        public event System.EventHandler<getRTGSBankDosFileCompletedEventArgs> getRTGSBankDosFileCompleted;
         
-        public event System.EventHandler<getRTGSBankSearchCompletedEventArgs> getRTGSBankSearchCompleted {
-            add { CombineCompletedHandler(ref accf, value); }
-            remove { RemoveCompletedHandler(ref accf, value); }
-        }
+        public event System.EventHandler<getRTGSBankSearchCompletedEventArgs> getRTGSBankSearchCompleted;
         
-        public event System.EventHandler<GetPaymentDeterminationCompletedEventArgs> GetPaymentDeterminationCompleted {
-            add { CombineCompletedHandler(ref accg, value); }
-            remove { RemoveCompletedHandler(ref accg, value); }
-        }
+        public event System.EventHandler<GetPaymentDeterminationCompletedEventArgs> GetPaymentDeterminationCompleted;
     }
 }
