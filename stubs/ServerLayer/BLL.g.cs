@@ -51,8 +51,8 @@ namespace BLL
     {
         public BLLBranchGrpMaster(Model.modUser CurrentUserObj) { }
         public string DelBranchGrp(string tcCtclBrCode, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getBranchGrpMaster(string OptionName, ref string[] RoleButtonArrey, ref string lcResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getBranchGrpMaster(out System.Collections.Generic.List<string> RoleButton, out string lcResult, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBranchGrpMaster(string OptionName, ref string[] RoleButtonArrey, ref string lcResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBranchGrpMaster(out System.Collections.Generic.List<string> RoleButton, out string lcResult, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertBrGroup(string tcCtclBrCode, string tcAdminGrpCode, string OptionName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -80,7 +80,7 @@ namespace BLL
     public class BLLCTCLIPMaster
     {
         public BLLCTCLIPMaster(Model.modUser CurrentUserObj) { }
-        public clsZipFile getCTCLIPMaster(string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCTCLIPMaster(string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveCTCLIPMast(string tcOptionName, string tcAction, string tcIpAddr, string tcBranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -463,10 +463,10 @@ namespace BLL
     {
         public BLLStateWiseStamp(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getcommodityDet(string tcExch, string tcState, string tcSearchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getDisplayJvInvoicenumber(string tcState, string tcFromDate, string tcToDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDisplayJvInvoicenumber(string tcState, string tcFromDate, string tcToDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getGenerateJvInvoicenumber(string tcState, string tcFromDate, string tcToDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStatelookup() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getStateWiseStamp(string ExchCode, string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getStateWiseStamp(string ExchCode, string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertUpdateComDet(System.Collections.Generic.List<Model.StateWiseStampSC> lstDetails) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetStateWiseStamp(System.Collections.Generic.List<Model.StateWiseStampSC> lstState, string ExchCode, string lClientDet) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -571,7 +571,7 @@ namespace BLL
     {
         public bllAccountOpeningLetter(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientListTable(System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getDocument() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDocument() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAccuredBrok
@@ -1444,9 +1444,9 @@ namespace BLL
     public class bllCompBookTyp
     {
         public bllCompBookTyp(Model.modUser CurrentUserObj) { }
-        public clsZipFile getCourierGridDetails(string tcCourierCode, System.DateTime tdCourierdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getCouriermaster(string tcOrdercriteria, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getCouriermasterdaytoday(string tcOrdercriteria, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCourierGridDetails(string tcCourierCode, System.DateTime tdCourierdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCouriermaster(string tcOrdercriteria, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCouriermasterdaytoday(string tcOrdercriteria, string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripCodedetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int Count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getScripexbooktype(string tcScripcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertUpCorierDispatch(string CourierFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1505,7 +1505,7 @@ namespace BLL
     {
         public bllCorporateCtctlDealer(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetBranchDealerCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetCorporateCTCLDealer(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCorporateCTCLDealer(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCorporateCTCLDealer(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetCorporateCTCLDealer(string CTCLGroupCode, string CTCLDealerCode, string CTCLCurrDealerCode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1599,7 +1599,7 @@ namespace BLL
         public bllDebarredEntity(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDebarredAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDebarredDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetDebarredEntity(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDebarredEntity(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateDebarredEntity(DebarredEntityParam vDebarredEntity, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1718,7 +1718,7 @@ namespace BLL
     public class bllDistinctValuation
     {
         public bllDistinctValuation(Model.modUser CurrentUserObj) { }
-        public clsZipFile GetDistinctValuation(out List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDistinctValuation(out List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDistinctValuation(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpDelDistinctValuation(string UpdatingString, string ROWID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1778,7 +1778,7 @@ namespace BLL
     public class bllExcWiseSetupParam
     {
         public bllExcWiseSetupParam(Model.modUser CurrentUserObj) { }
-        public clsZipFile GetExcWiseSetupParam(string ExchangeCode, string Operation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetExcWiseSetupParam(string ExchangeCode, string Operation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetExcWiseSetupParam(string CExchangeCode, string COperation, string CReinitializedContracton, string CReinitializedBill, string CMainMember, string CMembershipCode, string CAuthorizedSignatory1, string CAuthorizedSignatory2, string CSebiRegistrationNumber, double NServiceTax, double NDeliveryTurnoverTax, double NJobbingTurnoverTax, double NOtherCharges, string CStampOn, double NJobStampCharges, string CCarryForwardTaxes, string CServiceTaxHeader, string CTurnoverJobTaxHeader, string CTurnoverDelTaxHeader, string COtherHeader, string CStampHeader, string CNsdlClientId, string CRoundOffTax, string CFaYear, string CFuturesClearingCode, string CDadLaonRealized, string CNsdlDCcode, string CCDslDpId, string CCDslDpCode, string CBrokerageServTaxIncl, string CClubTrade, string CClubLevel, int NPrefTouse, string CParentBrokerClubTrade, double NDerivativesOtherCharges, double NDerivativesStampCharges, double NFuturesCharges, string COtherChargesInrs, string CStampChargesInrs, string CToChargesInrs, string CCBblDpId, string CEnableAddition, double NDeliveryStampCharges, string CContractBillCombine, string CAutoCreateSeries, string CToChargeOnStkPrem, string CPrintBalance, string CAutoCreateScrip, string CCdslPrincipalAccount, string CNsdlCmBpId, string COtherCmBpId, string CTaxesOnMarketRate, string CAllowCustodianMarkup, string CServiceTaxRegistrationNumber, string CEarlyPayInAccountNumber, string CInternalTerminal, string CIgnoreTaxesOnCloseOut, int NBatId, string CCdslClearingMemberId, double NSttexCashJob, double NSttexCashDel, double NSttexfutJob, string CSttCashDelHeader, string CSttCashJobHeader, string CSttDerJobHeader, string COddlotDelCharge, int NTMinus, string CGlobalMarginSeperate, string CMapInId, string CDirector1, string CDirector2, string CDirector3, string CDirector4, string CDirector5, string CAuthorizedSignatory3, string CAuthorizedSignatory4, double NJobStampOCharges, double NDeliveryStampOCharges, double NFuturesOwnCharges, string CIgnoreBillCharges, double NOptTot, string CBookEqualBrokerage, string CFMCMembership, string CTradingMemberExist, double NCessCharges, int NServTaxOnTurn, int NServTaxOnOthers, string CComplianceOfficer, string CComplianceEmailid, string CComplianceContact, string CExchangeEmailid, DateTime DVerifiedDate, int Nverified, double NVatCharges, string CVatHeader) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1857,8 +1857,8 @@ namespace BLL
     public class bllFTPrefrenceRiskTempMaster
     {
         public bllFTPrefrenceRiskTempMaster(Model.modUser CurrentUserObj) { }
-        public clsZipFile CheckConcateString(string ConcateString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetFTPrefrenceRiskTempMaster(out List<string> RoleButton, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CheckConcateString(string ConcateString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetFTPrefrenceRiskTempMaster(out List<string> RoleButton, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFTPrefrenceRiskTempMaster(string tcOptionType, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetFTPrefrenceRiskTempMaster(ModFTPrefRiskTemplate vFTParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2151,7 +2151,7 @@ namespace BLL
     {
         public bllInstrumentMaster(Model.modUser CurrentUserObj) { }
         public string ExProcInstrumentMast(Model.InstrumentMaterParam vGetProcsInstruMastParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getChequeBounceBoxMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getChequeBounceBoxMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDosInstMast(string tcfilename, int tncopies, int tnFileType, string tcFirmname, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getHSNDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInstrumentDetails(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2341,7 +2341,7 @@ namespace BLL
     {
         public bllMasterCreation(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientCount(System.Nullable<int> CurrentRecord, bool AllRecords, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllMasterFileTransmission
@@ -2596,8 +2596,8 @@ namespace BLL
         public Model.clsZipFile getPOAIdDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPOAIdMaster(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetSubProductDetails(Model.SubProductMasterSC vSubProductParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetSubProductMaster(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getSubProductMaster(out int count, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetSubProductMaster(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getSubProductMaster(out int count, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPOAPayin
@@ -2636,8 +2636,8 @@ namespace BLL
     public class bllPaymentDetermination
     {
         public bllPaymentDetermination(Model.modUser CurrentUserObj) { }
-        public clsZipFile getBranchCodes() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetExceptionalDealerBranch(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBranchCodes() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetExceptionalDealerBranch(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetExceptionalDealerBranch(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPaymentDetermination(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetPaymentDetermination(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3066,7 +3066,7 @@ namespace BLL
         public bllSlipBookMaster(Model.modUser CurrentUserObj) { }
         public string ExProcSlipBookMast(Model.slipbookdetailsParam vGetProcSlipBookExeParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosSlipMaster(string ccboDepository, string ccboDepositoryBooktype, string tcfilename, int tncopies, int tnFileType, int nchkentDepo, int nchkentSliptype, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getNBFCPoaClientSlipBookMaster(out List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getNBFCPoaClientSlipBookMaster(out List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getslipbook(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3104,9 +3104,9 @@ namespace BLL
     public class bllSpanPickupMaster
     {
         public bllSpanPickupMaster(Model.modUser CurrentUserObj) { }
-        public clsZipFile ChargeCodeSearch(string tcmainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ChargeCodeSearch(string tcmainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSpanPickup(string tcChargeCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getSpanPickUpDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getSpanPickUpDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ModifySpanData(System.Collections.Generic.List<Model.SpanPickup> _lstSpanData, string UserOperation, string oldChargCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SpanPickupData(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SpanPickupExcel(System.Nullable<int> p0, bool p1, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3396,7 +3396,7 @@ namespace BLL
     {
         public bllWMSDetails(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile get2or3dpdetails(string Clientcode, string Optiion) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string WMSUpdateData(string FileName, string Optiion) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }

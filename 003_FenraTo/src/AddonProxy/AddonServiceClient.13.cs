@@ -28,7 +28,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.UpdateHRTEntryDetailsCompleted != null) {
                         this.UpdateHRTEntryDetailsCompleted(this, new UpdateHRTEntryDetailsCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -83,7 +83,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.InsertAutoDetailsCompleted != null) {
                         this.InsertAutoDetailsCompleted(this, new InsertAutoDetailsCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -141,7 +141,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.GetHirerchyDetailsCompleted != null) {
                         this.GetHirerchyDetailsCompleted(this, new GetHirerchyDetailsCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -199,7 +199,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.AddHirerchyMasterCompleted != null) {
                         this.AddHirerchyMasterCompleted(this, new AddHirerchyMasterCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -256,7 +256,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.GetHierarchy_DataCompleted != null) {
                         this.GetHierarchy_DataCompleted(this, new GetHierarchy_DataCompletedEventArgs(new object[] {
-                                mResult, vCount, RoleButton}, _Exception, false, userState));
+                                mResult, vCount, RoleButton}, _Exception, false, null));
                     }
                 }));
             });
@@ -318,7 +318,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.HierarchyExcelDetCompleted != null) {
                         this.HierarchyExcelDetCompleted(this, new HierarchyExcelDetCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -376,7 +376,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.SaveDataCompleted != null) {
                         this.SaveDataCompleted(this, new SaveDataCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -434,7 +434,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.GetFrontendTempDataCompleted != null) {
                         this.GetFrontendTempDataCompleted(this, new GetFrontendTempDataCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -490,7 +490,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getMasterDataCompleted != null) {
                         this.getMasterDataCompleted(this, new getMasterDataCompletedEventArgs(new object[] {
-                                mResult, RoleButton}, _Exception, false, userState));
+                                mResult, RoleButton}, _Exception, false, null));
                     }
                 }));
             });
@@ -548,7 +548,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getKycDocCompleted != null) {
                         this.getKycDocCompleted(this, new getKycDocCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -607,7 +607,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getExchfilenameCompleted != null) {
                         this.getExchfilenameCompleted(this, new getExchfilenameCompletedEventArgs(new object[] {
-                                mResult, tcFileFormat}, _Exception, false, userState));
+                                mResult, tcFileFormat}, _Exception, false, null));
                     }
                 }));
             });
@@ -668,7 +668,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getCanclibankCompleted != null) {
                         this.getCanclibankCompleted(this, new getCanclibankCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -726,7 +726,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getcanaraexportCompleted != null) {
                         this.getcanaraexportCompleted(this, new getcanaraexportCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -822,7 +822,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.SendForgetPasswordCompleted != null) {
                         this.SendForgetPasswordCompleted(this, new SendForgetPasswordCompletedEventArgs(new object[] {
-                                mResult, vVerificationCode}, _Exception, false, userState));
+                                mResult, vVerificationCode}, _Exception, false, null));
                     }
                 }));
             });
@@ -883,7 +883,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.SetUserPasswordCompleted != null) {
                         this.SetUserPasswordCompleted(this, new SetUserPasswordCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -943,7 +943,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getdealerrankCompleted != null) {
                         this.getdealerrankCompleted(this, new getdealerrankCompletedEventArgs(new object[] {
-                                mResult, lcFilename, tcdealerfile}, _Exception, false, userState));
+                                mResult, lcFilename, tcdealerfile}, _Exception, false, null));
                     }
                 }));
             });
@@ -1007,7 +1007,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.GetFormDefaultParamCompleted != null) {
                         this.GetFormDefaultParamCompleted(this, new GetFormDefaultParamCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -1065,7 +1065,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.SaveDefSettingCompleted != null) {
                         this.SaveDefSettingCompleted(this, new SaveDefSettingCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -1122,7 +1122,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.SendOTPCompleted != null) {
                         this.SendOTPCompleted(this, new SendOTPCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });
@@ -1180,7 +1180,7 @@ namespace FenraTo.AddonProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.GetRolesDetailsCompleted != null) {
                         this.GetRolesDetailsCompleted(this, new GetRolesDetailsCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });

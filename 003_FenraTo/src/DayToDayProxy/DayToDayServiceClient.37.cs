@@ -591,7 +591,7 @@ namespace FenraTo.DayToDayProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getclientdefaulterCompleted != null) {
                         this.getclientdefaulterCompleted(this, new getClientdefaulterCompletedEventArgs(new object[] {
-                                mResult}, _Exception, false, userState));
+                                mResult}, _Exception, false, null));
                     }
                 }));
             });

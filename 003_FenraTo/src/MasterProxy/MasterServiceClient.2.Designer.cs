@@ -100,7 +100,7 @@ namespace FenraTo.MasterProxy {
         public void getContentBranchFamilyAsync(int? vRecordnumber, bool AllRecords, bool Combo, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 int Count = default(int);
-                clsZipFile mResult = default(clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     mResult = ServiceFactory.CreateMasterClient().getContentBranchFamily(vRecordnumber, AllRecords, Combo, out Count);
@@ -120,7 +120,7 @@ namespace FenraTo.MasterProxy {
         public void getrmscatlookupAsync(Model.rmscatlookup rmscat, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 string RoleButton = default(string);
-                clsZipFile mResult = default(clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     mResult = ServiceFactory.CreateMasterClient().getrmscatlookup(rmscat, out RoleButton);

@@ -52,7 +52,7 @@ namespace FenraTo.MasterProxy {
         public void GetAMLLoadAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcCalledFor, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 int count = default(int);
-                List<string> RoleButton = default(List<string>);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {

@@ -27,7 +27,7 @@ namespace FenraTo.MasterProxy {
         
         public void GetExcWiseSetupParamAsync(string ExchangeCode, string Operation, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                clsZipFile mResult = default(clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -71,8 +71,8 @@ namespace FenraTo.MasterProxy {
         
         public void GetDistinctValuationAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                List<string> RoleButton = default(List<string>);
-                clsZipFile mResult = default(clsZipFile);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -117,8 +117,8 @@ namespace FenraTo.MasterProxy {
         public void GetExceptionalDealerBranchAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 int count = default(int);
-                List<string> RoleButton = default(List<string>);
-                clsZipFile mResult = default(clsZipFile);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -140,7 +140,7 @@ namespace FenraTo.MasterProxy {
         
         public void getBranchCodesAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                clsZipFile mResult = default(clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -185,8 +185,8 @@ namespace FenraTo.MasterProxy {
         public void GetCorporateCTCLDealerAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 int count = default(int);
-                List<string> RoleButton = default(List<string>);
-                clsZipFile mResult = default(clsZipFile);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -208,7 +208,7 @@ namespace FenraTo.MasterProxy {
         
         public void getBranchDealerCodeAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                clsZipFile mResult = default(clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     mResult = ServiceFactory.CreateMasterClient().getBranchDealerCode();
@@ -249,8 +249,8 @@ namespace FenraTo.MasterProxy {
         
         public void GetFTPrefrenceRiskTempMasterAsync(string tcOptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                List<string> RoleButton = default(List<string>);
-                clsZipFile mResult = default(clsZipFile);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -294,7 +294,7 @@ namespace FenraTo.MasterProxy {
         
         public void CheckConcateStringAsync(string ConcateString, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                clsZipFile mResult = default(clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -316,7 +316,7 @@ namespace FenraTo.MasterProxy {
         
         public void getDocumentAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                clsZipFile mResult = default(clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -338,7 +338,7 @@ namespace FenraTo.MasterProxy {
         
         public void GetClientListTableAccountAsync(System.DateTime StartDate, System.DateTime EndDate, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                clsZipFile mResult = default(clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     mResult = ServiceFactory.CreateMasterClient().GetClientListTableAccount(StartDate, EndDate);
@@ -358,8 +358,8 @@ namespace FenraTo.MasterProxy {
         public void GetDebarredEntityAsync(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 int vCount = default(int);
-                List<string> RoleButton = default(List<string>);
-                clsZipFile mResult = default(clsZipFile);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -403,7 +403,7 @@ namespace FenraTo.MasterProxy {
         
         public void getClientlisttableAsync(string lcBankcode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                clsZipFile mResult = default(clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -425,8 +425,8 @@ namespace FenraTo.MasterProxy {
         
         public void getBranchCTCLimitAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                List<string> RoleButton = default(List<string>);
-                clsZipFile mResult = default(clsZipFile);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     mResult = ServiceFactory.CreateMasterClient().getBranchCTCLimit(out RoleButton);
@@ -464,8 +464,8 @@ namespace FenraTo.MasterProxy {
         
         public void getNEATeminalregAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                List<string> RoleButton = default(List<string>);
-                clsZipFile mResult = default(clsZipFile);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     mResult = ServiceFactory.CreateMasterClient().getNEATeminalreg(out RoleButton);
@@ -503,8 +503,8 @@ namespace FenraTo.MasterProxy {
         
         public void getNBFCPoaClientSlipBookMasterAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                List<string> RoleButton = default(List<string>);
-                clsZipFile mResult = default(clsZipFile);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
@@ -526,7 +526,7 @@ namespace FenraTo.MasterProxy {
         
         public void getClientMasterAsync(string tcMainstring, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                clsZipFile mResult = default(clsZipFile);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)

@@ -298,8 +298,8 @@ namespace FenraTo.MasterProxy
         object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 int vCount = default(int);
-                List<string> RoleButton = default(List<string>);
-                clsZipFile mResult = default(clsZipFile);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
+                Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)

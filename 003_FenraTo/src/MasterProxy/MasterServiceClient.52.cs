@@ -72,7 +72,7 @@ namespace FenraTo.MasterProxy {
         public void GetTurnoverBrokerageViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string tcOptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 int vCount = default(int);
-                List<string> RoleButton = default(List<string>);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
@@ -162,7 +162,7 @@ namespace FenraTo.MasterProxy {
         public void GetClientScripBrokerageViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcScripCode, string tcOptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 int vCount = default(int);
-                List<string> RoleButton = default(List<string>);
+                System.Collections.Generic.List<string> RoleButton = default(System.Collections.Generic.List<string>);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {

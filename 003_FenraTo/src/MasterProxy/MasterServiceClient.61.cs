@@ -155,7 +155,7 @@ namespace FenraTo.MasterProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.getRegionalDetailsCompleted != null) {
                         this.getRegionalDetailsCompleted(this, new getRegionalDetailsCompletedEventArgs(new object[] {
-                                mResult, RoleButton}, _Exception, false, userState));
+                                mResult, RoleButton}, _Exception, false, null));
                     }
                 }));
             });
@@ -178,7 +178,7 @@ namespace FenraTo.MasterProxy {
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.GetZonalCodeCompleted != null) {
                         this.GetZonalCodeCompleted(this, new GetZonalCodeCompletedEventArgs(new object[] {
-                                mResult, RoleButton}, _Exception, false, userState));
+                                mResult, RoleButton}, _Exception, false, null));
                     }
                 }));
             });

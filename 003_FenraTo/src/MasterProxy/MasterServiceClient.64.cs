@@ -52,7 +52,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         public void getDisplayJvInvoicenumberAsync(string tcState, string tcFromDate, string tcToDate, object userState = null)
         {
-            clsZipFile _Result = default(clsZipFile);
+            Model.clsZipFile _Result = default(Model.clsZipFile);
             Exception _Exception = null;
 
             try
@@ -192,7 +192,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         public void getStateWiseStampAsync(string ExchCode, string Clientcode, object userState = null)
         {
-            clsZipFile _Result = default(clsZipFile);
+            Model.clsZipFile _Result = default(Model.clsZipFile);
 
             Exception _Exception = null;
 
@@ -280,7 +280,7 @@ namespace FenraTo.MasterProxy
         public void getBranchGrpMasterAsync(string OptionName, object userState = null)
         {
 
-            clsZipFile res = default(clsZipFile);
+            Model.clsZipFile res = default(Model.clsZipFile);
             // Starts empty rather than null, so handlers receive an empty message when no call
             // assigns it.
             string lcResult = string.Empty;
@@ -424,7 +424,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         public void getCTCLIPMasterAsync(string tcOptionName, object userState = null)
         {
-            clsZipFile _Result = default(clsZipFile);
+            Model.clsZipFile _Result = default(Model.clsZipFile);
 
             Exception _Exception = null;
 
@@ -593,7 +593,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         public void getChequeBounceBoxMasterAsync(object userState = null)
         {
-            clsZipFile _Result = default(clsZipFile);
+            Model.clsZipFile _Result = default(Model.clsZipFile);
 
             Exception _Exception = null;
 
@@ -685,7 +685,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         public void getSubProductMasterAsync(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, object userState = null)
         {
-            clsZipFile _Result = default(clsZipFile);
+            Model.clsZipFile _Result = default(Model.clsZipFile);
 
             Exception _Exception = null;
             // Starts at zero, so a failed call reports a count of 0 alongside Error.
@@ -785,7 +785,7 @@ namespace FenraTo.MasterProxy
         public void getCouriermasterdaytodayAsync(string tcOrdercriteria, string tcMainstring, object userState = null)
         {
 
-            clsZipFile _Result = default(clsZipFile);
+            Model.clsZipFile _Result = default(Model.clsZipFile);
 
             Exception _Exception = null;
 
@@ -826,7 +826,7 @@ namespace FenraTo.MasterProxy
         public void getCourierGridDetailsAsync(string tcCourierCode, System.DateTime tdCourierdate, object userState = null)
         {
 
-            clsZipFile _Result = default(clsZipFile);
+            Model.clsZipFile _Result = default(Model.clsZipFile);
 
             Exception _Exception = null;
 
@@ -911,7 +911,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         public void getSpanPickUpDetailsAsync(object userState = null)
         {
-            clsZipFile _Result = default(clsZipFile);
+            Model.clsZipFile _Result = default(Model.clsZipFile);
 
             Exception _Exception = null;
 
@@ -953,7 +953,7 @@ namespace FenraTo.MasterProxy
         /// </summary>
         public void ChargeCodeSearchAsync(string tcmainstring, object userState = null)
         {
-            clsZipFile _Result = default(clsZipFile);
+            Model.clsZipFile _Result = default(Model.clsZipFile);
 
             Exception _Exception = null;
 
