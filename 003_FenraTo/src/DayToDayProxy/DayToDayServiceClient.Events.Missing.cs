@@ -31,5 +31,15 @@ namespace FenraTo.DayToDayProxy {
         public event System.EventHandler<saveipoallocCompletedEventArgs> saveipoallocCompleted;
         
         public event System.EventHandler<setCustodialTradesPOARequestCompletedEventArgs> setCustodialTradesPOARequestCompleted;
+        
+        public event System.EventHandler<getDPCodesCompletedEventArgs> getDPCodesCompleted;
+        
+        public event System.EventHandler<getDeliveryRequestCompletedEventArgs> getDeliveryRequestCompleted;
+        
+        public event System.EventHandler<InsertUpdateDeliveryRequestCompletedEventArgs> InsertUpdateDeliveryRequestCompleted;
+        
+        public event System.EventHandler<getSecuritytoNBFCCompletedEventArgs> getSecuritytoNBFCCompleted;
+        
+        public event System.EventHandler<ExportIntMktShortCompletedEventArgs> ExportIntMktShortCompleted;
     }
 }

@@ -892,42 +892,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void GetSetupDividendReferenceMasterAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType, object userState) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				int vCount = 0;
-				int SearchRecNo = 0;
-
-				Exception _Exception = null;
-				Model.clsZipFile mResult = null;
-				try
-				{
-
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).GetSetupDividendReferenceMaster(vRecordnumber, AllRecords, out vCount, SearchRecord, lcOownCode, tcOptionType, out SearchRecNo);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.GetSetupDividendReferenceMaster(out vCount, out SearchRecNo, vRecordnumber, AllRecords, SearchRecord, lcOownCode, tcOptionType);
-
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.GetSetupDividendReferenceMasterCompleted != null))
-					this.GetSetupDividendReferenceMasterCompleted(this, new GetSetupDividendReferenceMasterCompletedEventArgs(new object[] {
-									mResult,
-									vCount,
-									SearchRecNo}, _Exception, false, userState));
-			}));
-        }
 
         private void OnGetSetupDividendReferenceMasterCompleted(object state) {
             if ((this.GetSetupDividendReferenceMasterCompleted != null)) {
@@ -936,41 +900,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void GetSetupDividendReferenceDetailsAsync() {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-				List<string> lcArray1 = new List<string>();
-
-
-				Exception _Exception = null;
-				Model.clsZipFile mResult = null;
-				try
-				{
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).GetSetupDividendReferenceDetails(out this.RoleButtonArrey);
-						this.RoleButton = new List<string>(this.RoleButtonArrey);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-
-						mResult = lMasterProxy.GetSetupDividendReferenceDetails(out lcArray1);
-						this.RoleButton = lcArray1;
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.GetSetupDividendReferenceDetailsCompleted != null))
-					this.GetSetupDividendReferenceDetailsCompleted(this, new GetSetupDividendReferenceDetailsCompletedEventArgs(new object[] {
-									mResult,
-									this.RoleButton}, _Exception, false, null));
-			}));
-        }
 
         private void OnGetSetupDividendReferenceDetailsCompleted(object state) {
             if ((this.GetSetupDividendReferenceDetailsCompleted != null)) {
@@ -979,37 +908,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void SearchSetupDividendReferenceAsync(string lcSearchstring, string lcSubString) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-
-				Exception _Exception = null;
-				Model.clsZipFile mResult = null;
-				try
-				{
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).SearchSetupDividendReference(lcSearchstring, lcSubString);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.SearchSetupDividendReference(lcSearchstring, lcSubString);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.SearchSetupDividendReferenceCompleted != null))
-					this.SearchSetupDividendReferenceCompleted(this, new SearchSetupDividendReferenceCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnSearchSetupDividendReferenceCompleted(object state) {
             if ((this.SearchSetupDividendReferenceCompleted != null)) {
@@ -1025,36 +923,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void ValidateDividendAgreementAsync(string lcMainCode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				bool mResult = false;
-				try
-				{
-
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateDividendAgreement(lcMainCode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.ValidateDividendAgreement(lcMainCode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.ValidateDividendAgreementCompleted != null))
-					this.ValidateDividendAgreementCompleted(this, new ValidateDividendAgreementCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnValidateDividendAgreementCompleted(object state) {
             if ((this.ValidateDividendAgreementCompleted != null)) {
@@ -1063,35 +931,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void ValidateDividendReferenceRemovalAsync(string lcMainCode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				bool mResult = false;
-				try
-				{
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateDividendReferenceRemoval(lcMainCode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.ValidateDividendReferenceRemoval(lcMainCode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.ValidateDividendReferenceRemovalCompleted != null))
-					this.ValidateDividendReferenceRemovalCompleted(this, new ValidateDividendReferenceRemovalCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnValidateDividendReferenceRemovalCompleted(object state) {
             if ((this.ValidateDividendReferenceRemovalCompleted != null)) {
@@ -1100,36 +939,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void ValidateExchangeRemovalAsync(string lcScripcode, string lcMaincode, string lcSettlementNo, string lcExchangeCode, string tcSeriesCode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				bool mResult = false;
-				try
-				{
-
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateExchangeRemoval(lcScripcode, lcMaincode, lcSettlementNo, lcExchangeCode, tcSeriesCode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.ValidateExchangeRemoval(lcScripcode, lcMaincode, lcExchangeCode, tcSeriesCode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.ValidateExchangeRemovalCompleted != null))
-					this.ValidateExchangeRemovalCompleted(this, new ValidateExchangeRemovalCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnValidateExchangeRemovalCompleted(object state) {
             if ((this.ValidateExchangeRemovalCompleted != null)) {
@@ -1138,36 +947,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void ValidateExchangeCsvDuplicateAsync(string lcScripcode, string lcExchangeCode, string tcSeriesCode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				string mResult = null;
-				try
-				{
-
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateExchangeCsvDuplicate(lcScripcode, lcExchangeCode, tcSeriesCode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.ValidateExchangeCsvDuplicate(lcScripcode, lcExchangeCode, tcSeriesCode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.ValidateExchangeCsvDuplicateCompleted != null))
-					this.ValidateExchangeCsvDuplicateCompleted(this, new ValidateExchangeCsvDuplicateCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnValidateExchangeCsvDuplicateCompleted(object state) {
             if ((this.ValidateExchangeCsvDuplicateCompleted != null)) {
@@ -1176,35 +955,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void ValidateBrokerageSettNoAsync(int tnSettnoSearch) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				int mResult = 0;
-				try
-				{
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllSetupDividendReferenceMaster(CurrentUserObj).ValidateBrokerageSettNoAsync(tnSettnoSearch);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.ValidateBrokerageSettNo(tnSettnoSearch);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.ValidateBrokerageSettNoCompleted != null))
-					this.ValidateBrokerageSettNoCompleted(this, new ValidateBrokerageSettNoCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnValidateBrokerageSettNoCompleted(object state) {
             if ((this.ValidateBrokerageSettNoCompleted != null)) {
@@ -1213,33 +963,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void WebBrokerageServiceDeleAsync(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcClientcode, string tcScripcode, int tnProductcode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				try
-				{
-					if (this.TwoTier)
-					{
-						new BLL.bllWebPortalBrokerage(CurrentUserObj).WebBrokerageServiceDele(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						lMasterProxy.WebBrokerageServiceDele(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.WebBrokerageServiceDeleCompleted != null))
-					this.WebBrokerageServiceDeleCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs(_Exception, false, null));
-			}));
-        }
 
         private void OnWebBrokerageServiceDeleCompleted(object state) {
             if ((this.WebBrokerageServiceDeleCompleted != null)) {
@@ -1248,39 +971,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void getWebPortalBrokOtherDtlsAsync() {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-				List<string> lcArray1;
-
-				Exception _Exception = null;
-				Model.clsZipFile mResult = null;
-				try
-				{
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).getWebPortalBrokOtherDtls(out this.RoleButtonArrey);
-						this.RoleButton = new List<string>(this.RoleButtonArrey);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.getWebPortalBrokOtherDtls(out lcArray1);
-						this.RoleButton = lcArray1;
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.getWebPortalBrokOtherDtlsCompleted != null))
-					this.getWebPortalBrokOtherDtlsCompleted(this, new getWebPortalBrokOtherDtlsCompletedEventArgs(new object[] {
-									mResult,
-									this.RoleButton}, _Exception, false, null));
-			}));
-        }
 
         private void OngetWebPortalBrokOtherDtlsCompleted(object state) {
             if ((this.getWebPortalBrokOtherDtlsCompleted != null)) {
@@ -1296,37 +986,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void GetWebPortalBrokrageParaViewAsync(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcClientcode, string tcScripcode, int tnProductcode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				Model.clsZipFile mResult = null;
-				try
-				{
-
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).GetWebPortalBrokrageParaView(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.GetWebPortalBrokrageParaView(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
-
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.GetWebPortalBrokrageParaViewCompleted != null))
-					this.GetWebPortalBrokrageParaViewCompleted(this, new GetWebPortalBrokrageParaViewCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnGetWebPortalBrokrageParaViewCompleted(object state) {
             if ((this.GetWebPortalBrokrageParaViewCompleted != null)) {
@@ -1335,36 +994,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void GetWebPortalBrokrageParaEditAsync(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcClientcode, string tcScripcode, int tnProductcode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				Model.clsZipFile mResult = null;
-				try
-				{
-
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalBrokerage(CurrentUserObj).GetWebPortalBrokrageParaEdit(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.GetWebPortalBrokrageParaEdit(tcExchcode, tcBooktypecode, tnSettlement, tcClientcode, tcScripcode, tnProductcode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.GetWebPortalBrokrageParaEditCompleted != null))
-					this.GetWebPortalBrokrageParaEditCompleted(this, new GetWebPortalBrokrageParaEditCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnGetWebPortalBrokrageParaEditCompleted(object state) {
             if ((this.GetWebPortalBrokrageParaEditCompleted != null)) {
@@ -1373,34 +1002,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void WebAuthenticationDeleAsync(string tcClientcode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				try
-				{
-
-					if (this.TwoTier)
-					{
-						new BLL.bllWebPortalAuthentication(CurrentUserObj).WebAuthenticationDele(tcClientcode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						lMasterProxy.WebAuthenticationDele(tcClientcode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.WebAuthenticationDeleCompleted != null))
-					this.WebAuthenticationDeleCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs(_Exception, false, null));
-			}));
-        }
 
         private void OnWebAuthenticationDeleCompleted(object state) {
             if ((this.WebAuthenticationDeleCompleted != null)) {
@@ -1416,35 +1017,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void GetWebAuthenticationMasterViewAsync(string lcClientCode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				Model.clsZipFile mResult = null;
-				try
-				{
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).GetWebAuthenticationMasterView(lcClientCode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.GetWebAuthenticationMasterView(lcClientCode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.GetWebAuthenticationMasterViewCompleted != null))
-					this.GetWebAuthenticationMasterViewCompleted(this, new GetWebAuthenticationMasterViewCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnGetWebAuthenticationMasterViewCompleted(object state) {
             if ((this.GetWebAuthenticationMasterViewCompleted != null)) {
@@ -1453,35 +1025,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void GetWebAuthenticationMasterEditAsync(string lcClientCode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				Model.clsZipFile mResult = null;
-				try
-				{
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).GetWebAuthenticationMasterEdit(lcClientCode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.GetWebAuthenticationMasterEdit(lcClientCode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.GetWebAuthenticationMasterEditCompleted != null))
-					this.GetWebAuthenticationMasterEditCompleted(this, new GetWebAuthenticationMasterEditCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnGetWebAuthenticationMasterEditCompleted(object state) {
             if ((this.GetWebAuthenticationMasterEditCompleted != null)) {
@@ -1490,36 +1033,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void ValidateWebAuthenDuplicateAsync(string lcClientCode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				bool mResult = false;
-				try
-				{
-
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).ValidateWebAuthenDuplicate(lcClientCode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.ValidateWebAuthenDuplicate(lcClientCode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.ValidateWebAuthenDuplicateCompleted != null))
-					this.ValidateWebAuthenDuplicateCompleted(this, new ValidateWebAuthenDuplicateCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnValidateWebAuthenDuplicateCompleted(object state) {
             if ((this.ValidateWebAuthenDuplicateCompleted != null)) {
@@ -1528,36 +1041,6 @@ namespace FenraTo.MasterProxy {
             }
         }
 
-        /// <remarks/>
-        public void ValidateWebAuthenRemovalAsync(string lcClientCode) {
-			System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() =>
-			{
-
-				Exception _Exception = null;
-				bool mResult = false;
-				try
-				{
-
-					if (this.TwoTier)
-					{
-						mResult = new BLL.bllWebPortalAuthentication(CurrentUserObj).ValidateWebAuthenRemoval(lcClientCode);
-					}
-					else
-					{
-							MasterProxy.MasterServiceClient lMasterProxy = null;
-						lMasterProxy = ServiceFactory.CreateMasterClient();
-						mResult = lMasterProxy.ValidateWebAuthenRemoval(lcClientCode);
-					}
-				}
-				catch (Exception lexec)
-				{
-					_Exception = lexec;
-				}
-				if ((this.ValidateWebAuthenRemovalCompleted != null))
-					this.ValidateWebAuthenRemovalCompleted(this, new ValidateWebAuthenRemovalCompletedEventArgs(new object[] {
-									mResult}, _Exception, false, null));
-			}));
-        }
 
         private void OnValidateWebAuthenRemovalCompleted(object state) {
             if ((this.ValidateWebAuthenRemovalCompleted != null)) {
