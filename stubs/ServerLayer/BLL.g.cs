@@ -957,17 +957,6 @@ namespace BLL
         public Model.clsZipFile InsertBrokTypeData(string tcfilename, string flag, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllBrokerageVariation
-    {
-        public bllBrokerageVariation(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getBrokCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientBrokDetails(Model.modBrokerageVariation param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getExtraChargesCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getproductCode(string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveBrokVariatn(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveExtraVariatn(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllBusinessIntel
     {
         public bllBusinessIntel(Model.modUser CurrentUserObj) { }
@@ -1220,12 +1209,6 @@ namespace BLL
         public Model.clsZipFile Olebilldisplay(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, int tnIgnoreexchange, bool tlJustdownload, bool tlFullscripname, string tcClientcode, string tcOperationtype, string tcFirmValue, out double BillZoomTotalDr, out double BillZoomTotalCr, out string BillZoomTotalNet, out string BookTypeName, out System.DateTime SettlementDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllClientCommItemModification
-    {
-        public bllClientCommItemModification(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetClientCommId(System.Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, ref int vCount, ref string[] p4) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllClientControl
     {
         public bllClientControl(Model.modUser CurrentUserObj) { }
@@ -1313,21 +1296,9 @@ namespace BLL
     {
         public bllClientOpeningDate(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientOpeningDate(System.DateTime ldStartDate, System.DateTime ldEndDate, string lcStatus, bool p3) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDormantSuspensionDetail(Model.DormantSuspensionDetail DormantSuspansionParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNavDetails(System.DateTime tdStartDate, System.DateTime tdEndDate, int tnOnlyTdaybalance, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetProbablespanDetails(System.DateTime tdStartdate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetRMClientDetails(string tcStatus, string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertNavDetails(System.Collections.Generic.List<Model.NAVRateUpdateSC> lstNav) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllClientQuery
-    {
-        public bllClientQuery(Model.modUser CurrentUserObj) { }
-        public void ClientQuerySave(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientQryIndDet(string OptName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getClientQueryDetails(string countryname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Data.DataTable getQueryDetailstbl(byte[] listObj, int nchkbranch, string tcBranchcode, int nchkclientcode, string ctxtFromClient, string ctxtToClient, string cFirmnumber, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcImportclientlist, int tnEntireDate, System.DateTime lcStartDate, System.DateTime lcEndDate, string Option, ref string[] FileList, int tnEntirefamily, string tcStartfamilycode, string tcEndFamilycode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getQueryDetailsTest() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientRiskTemplate
@@ -1387,25 +1358,10 @@ namespace BLL
         public string ImportJvProcess(Model.JvImportparam vJvImportparam, ref Model.clsZipFile SaveFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllClientdpidmaster
-    {
-        public bllClientdpidmaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetClientDMaster(string dpid) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetClientDPDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, ref int vCount, ref string[] p4) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDematDetails(string lcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetdpidDetails(Model.ClientmasterSplitdpid vAddressParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getdpSearchMaster(int tnAngleselection, string lcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllCmsBank
     {
         public bllCmsBank(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile CMSBankData(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionName, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string DataModifyOperation(Model.modCMSBank mParams, string UserAction, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBankCodeDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCMSBank(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionName, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetCmsBankDetails(Model.FullIntroducerMaster vExchParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCMSBankExcel(int? vRecordnumber, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCodeChange
@@ -1726,16 +1682,12 @@ namespace BLL
     public class bllDpMaster
     {
         public bllDpMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetBrokerAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetBrokerDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBrokerDetails(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDiectDPmaster(string DPMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDpDetails(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpLookupDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpMaster(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInternalCode(string InternalCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string UpdateBrokerMaster(Model.Paramaters.DpMasterParam vDpMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateDpMaster(DpMasterParam vDpMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2139,23 +2091,13 @@ namespace BLL
         public string UpdtCustMrksum(string tcFilename, string tcSaudaType, System.DateTime TdTrandate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllInstrumentCharges
-    {
-        public bllInstrumentCharges(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetIntruCharge(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile LoadExchInstru() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SaveInstrumentDetails(Model.modInstruChargesParam modInstruCharge, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllInstrumentMaster
     {
         public bllInstrumentMaster(Model.modUser CurrentUserObj) { }
         public string ExProcInstrumentMast(Model.InstrumentMaterParam vGetProcsInstruMastParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeBounceBoxMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDosInstMast(string tcfilename, int tncopies, int tnFileType, string tcFirmname, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getHSNDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInstrumentDetails(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string InsertHSNDetails(double nHSNCode, double nSACCode, double nCGSTPercent, double nSGSTPercent, double nIGSTPercent, double nUGSTPercent, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertUpdateChqBox(string cboxseries, int nboxfull, int ntotalentriesallowed, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2453,7 +2395,6 @@ namespace BLL
     {
         public bllNormalBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDosNormalBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDosNormalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNormalBrokerageBrowse(int tnAngelSelection, string tcMainstring, string tcSubstring, string tcOptionType, string tcCalledFor, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetNormalBrokerageUpdate(Model.NormalBrokerageParam vNormalBrokerageParam, string UserAction, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNormalBrokerageView(out int vCount, out double vMaxBrok, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2921,14 +2862,6 @@ namespace BLL
         public Model.clsZipFile GetScanUploadMasters(int tnAngleSelection, string tcMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
-    public class bllScripSpecificValuation
-    {
-        public bllScripSpecificValuation(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getScripvaluation(Model.ScripSpecificValuationParam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string ImportScripFile(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string Saveclientscripval(System.Collections.Generic.List<Model.ScripValuationGrid> listScrip) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
     public class bllScripWiseMarkupDelivery
     {
         public bllScripWiseMarkupDelivery(Model.modUser CurrentUserObj) { }
@@ -3105,18 +3038,7 @@ namespace BLL
     {
         public bllSpanPickupMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ChargeCodeSearch(string tcmainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSpanPickup(string tcChargeCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSpanPickUpDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string ModifySpanData(System.Collections.Generic.List<Model.SpanPickup> _lstSpanData, string UserOperation, string oldChargCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SpanPickupData(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SpanPickupExcel(System.Nullable<int> p0, bool p1, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-    }
-
-    public class bllSpanShortfallMasterDetails
-    {
-        public bllSpanShortfallMasterDetails(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetDetail(string tcChargeCode, double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SetSpanshortper(Model.ShortFallMasterSC _List, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSpecialTermsConditionBrokerage

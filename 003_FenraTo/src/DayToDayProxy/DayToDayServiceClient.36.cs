@@ -152,8 +152,8 @@ namespace FenraTo.DayToDayProxy {
                   tcScripcode, tcTranBooktypecode);
               System.Exception _Exception = null;
               ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                      if ((this.saveLiquidbeesallocCompleted != null)) {
-                        this.saveLiquidbeesallocCompleted(this, new saveliquidbeesallocCompletedEventArgs (new object[] {
+                      if ((this.saveliquidbeesallocCompleted != null)) {
+                        this.saveliquidbeesallocCompleted(this, new saveliquidbeesallocCompletedEventArgs (new object[] {
                           mResult
                         }, _Exception, false, userState));
                       }
@@ -165,8 +165,8 @@ namespace FenraTo.DayToDayProxy {
                   tcScripcode, tcTranBooktypecode);
             System.Exception _Exception = null;
             ((System.Windows.Application.Current.Dispatcher)).BeginInvoke(new System.Action(() => {
-                    if ((this.saveLiquidbeesallocCompleted != null)) {
-                      this.saveLiquidbeesallocCompleted(this, new saveliquidbeesallocCompletedEventArgs (new object[] {
+                    if ((this.saveliquidbeesallocCompleted != null)) {
+                      this.saveliquidbeesallocCompleted(this, new saveliquidbeesallocCompletedEventArgs (new object[] {
                         mResult
                       }, _Exception, false, userState));
                     }
@@ -176,8 +176,8 @@ namespace FenraTo.DayToDayProxy {
             catch (System.Exception mException) {
               System.Exception _Exception = mException;
           System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
-                  if ((this.saveLiquidbeesallocCompleted != null)) {
-                    this.saveLiquidbeesallocCompleted(this, new saveliquidbeesallocCompletedEventArgs(((object[])(null)), _Exception, false, userState));
+                  if ((this.saveliquidbeesallocCompleted != null)) {
+                    this.saveliquidbeesallocCompleted(this, new saveliquidbeesallocCompletedEventArgs(((object[])(null)), _Exception, false, userState));
                   }
           }));
             }

@@ -418,51 +418,6 @@ namespace FenraTo.MasterProxy {
             });
         }
 
-        /// <summary>
-        /// Same inputs and the same Completed event as the async wrapper, but the work runs on the
-        /// calling thread. Called from the UI thread, it blocks the UI until the service or
-        /// business layer returns.
-        /// </summary>
-        public void GetDosNormalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, object userState = null) {
-        // Starts as null, so if the call throws, mResult is still null when it reaches the
-        // dispatcher step.
-        object mResult = null;
-        // Starts as an empty string because the business-layer call takes it by ref, and a ref
-        // argument must be assigned before the call.
-        string p_OutputType = string.Empty;
-        try {
-            // With TwoTier set, the export runs in-process through bllNormalBrokerage for the
-            // current user, and no service channel is used.
-            if (TwoTier) {
-                // Here the output type is passed by ref, while the service path below uses out.
-                // Either way p_OutputType holds the produced value afterwards.
-                mResult = new BLL.bllNormalBrokerage(CurrentUserObj).GetDosNormalBrokerage(tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType, ref p_OutputType);
-            } else {
-                // This path creates a separate client from ServiceFactory instead of using this
-                // instance's channel, so it does not share state with the async wrappers' channel.
-                FenraTo.MasterProxy.MasterService client = ServiceFactory.CreateMasterClient();
-                mResult = client.GetDosNormalBrokerage(out p_OutputType, tcMainstring, tcfilename, tncopies, tnFileType, tcStartCode, tcEndCode, tcOptionType);
-            }
-        } catch (Exception ex) {
-            // Unlike the task-based wrappers, the dispatcher step below runs even after a failure.
-            // The error stored here is therefore reported by this method's own callback.
-            _Exception = ex;
-        }
-        // Posted with BeginInvoke even though the work ran on the caller's thread. The event is
-        // raised later, after this method has returned, never from inside this call.
-        System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(delegate
-        {
-            if (_Exception != null) {
-                通用请求错误处理(_Exception);
-                _Exception = null;
-            }
-            else {
-                // Same array layout as the async export: the result first, the output type second.
-                var e = new getDosNormalBrokerageCompletedEventArgs(new object[] { mResult, p_OutputType }, null, false, userState);
-                this.GetDosNormalBrokerageCompleted(this, e);
-            }
-        }));
-}
 
         public void GetDeliveryBrokerageViewAsync(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
