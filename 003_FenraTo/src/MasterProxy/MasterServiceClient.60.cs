@@ -181,12 +181,12 @@ namespace FenraTo.MasterProxy {
             {
                 if (TwoTier == true)
                 {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getEditRec(RecordNo, out Clientcode);
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getEditRec(RecordNo, ref Clientcode);
                 }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
-                    mResult = objectreguest.getEditRec(RecordNo, out Clientcode);
+                    mResult = objectreguest.getEditRec(RecordNo, ref Clientcode);
                 }
             }
             catch (Exception thisException)
@@ -367,7 +367,7 @@ namespace FenraTo.MasterProxy {
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
-                    mResult = objectreguest.getJointHolderDetails(RecordNo, out Clientcode);
+                    mResult = objectreguest.getJointHolderDetails(RecordNo, ref Clientcode);
                 }
             }
             catch (Exception thisException)
@@ -434,12 +434,12 @@ namespace FenraTo.MasterProxy {
             {
                 if (TwoTier == true)
                 {
-                    mResult = new BLL.bllClientInformation(CurrentUserObj).getFatcaDetails(RecordNo, out Clientcode, TabOption);
+                    mResult = new BLL.bllClientInformation(CurrentUserObj).getFatcaDetails(RecordNo, ref Clientcode, TabOption);
                 }
                 else
                 {
                     objectreguest = ServiceFactory.CreateMasterClient();
-                    mResult = objectreguest.getFatcaDetails(RecordNo, out Clientcode , TabOption);
+                    mResult = objectreguest.getFatcaDetails(RecordNo, ref Clientcode , TabOption);
                 }
             }
             catch (Exception thisException)
