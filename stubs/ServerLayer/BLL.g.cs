@@ -84,6 +84,17 @@ namespace BLL
         public string SaveCTCLIPMast(string tcOptionName, string tcAction, string tcIpAddr, string tcBranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class BLLCTCLTerminalBrok
+    {
+        public BLLCTCLTerminalBrok(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile DosITTurnover(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tnCopies, string tcFilename, string tcOptionType, string tcReportOutput, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getChangePymtReqStatus(System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getCtclMaster(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getITTurnoverReport(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getMasterDetails(string lcProductFirmFilter, string lcBranchFirmFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveChangePymtReqStatus(string p_Str, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class BLLCliNonUsingSw
     {
         public BLLCliNonUsingSw(Model.modUser CurrentUserObj) { }
@@ -127,6 +138,7 @@ namespace BLL
         public Model.clsZipFile getExchangeDetails(string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getLetterTheme(int tnDatasessionid, string tcBackend, string tcMainstring, string tcSubstring, string tcLedgerFilter, System.DateTime tdTodaydate, int tnAngleselection, string tcClientFilter, string tcCollateralFilter, string tcDbfalias, int tnScripvarmargin, int tnClearbalance, int tnEntireexchange, System.DateTime tdMarketdate, System.DateTime tdPoadate, System.DateTime tdMaxdate, int tnIgnoreIlliquid, double tnCloseout, double tnAdditionalmargin, string tcDatacriteria, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnIncludemargin, int tnExcludefo, int tnSetoff, string tcExchangecode, double interestAbove, int tnIgnoreHaircut, System.DateTime tdVoucherDate, short tnConsideralldone, int addCollateral, int benHolding, System.DateTime DematTranDate, ref string messageBody, int tnLowestratefirst, bool tlFinanceIncludemarginaccount, int tnApplyhaircuttorelstock, int tnPrintFinStat, int tnPrintDematStat, int tnBatchnumber, System.DateTime tdIlliquiddate, int tnIgnoreSebimtfproduct, int tnIncludepreviousyear, int tnIgnoreAdhoc, System.DateTime tdSettlementdate, int tnIgnorespanmaster) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSettlementmaster(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertClientTransfer(string p0, string fileName, string tcExchange, string tcSettlement, System.DateTime tdTransactionDate, int tnUniqueMenuID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<string> lastchequenoAndShowCash(string tcAccounttype, string tcCashbankcode, string tcSeriescode, int tnVoucherno) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SebiReportSave(System.DateTime TransDate, System.DateTime PayinDate, string ModeofSettle, int TotalClient, string lcFileName, System.DateTime tdVoucherDate, string BatchNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -180,6 +192,13 @@ namespace BLL
         public BLLDalvezoCMView(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getClientDetailView(Model.ModClient client) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientView() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class BLLDalvezoInterface
+    {
+        public BLLDalvezoInterface(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile DalvezoInterface(string tcFirmNumber, System.DateTime tdStartDate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExportDalvezoInterface(string tcFirmNumber, System.DateTime tdStartDate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLDebitCreditNote
@@ -245,6 +264,16 @@ namespace BLL
         public string getFinBal(string AccCode, System.DateTime startDate, int UseIntCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class BLLFranchiseeMISRpt
+    {
+        public BLLFranchiseeMISRpt(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile Fambreakupbrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string Fambrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Familycrossmonth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getMasterDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Robrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class BLLFrontEndPreference
     {
         public BLLFrontEndPreference(Model.modUser CurrentUserObj) { }
@@ -279,6 +308,7 @@ namespace BLL
         public Model.clsZipFile GetDataValidtion(int lnOrderPreference, string lcFirstExchange, string lcSecondExchange, string lcOffsetAc) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetGlobaloffset(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetGlobalOffsetAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getHRTEntryDetails(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOffSetAccDetails(string lcOffsetac, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOffsetDrCr() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateGlobaloffsetMaster(Model.GlobalOffsetMasterParam vGlobalOffsetMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -303,6 +333,9 @@ namespace BLL
     {
         public BLLIntroducerMISRpt(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile Introbreakupbrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Introbrokcompmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Introbrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Introcrossmonth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLLienFund
@@ -437,6 +470,7 @@ namespace BLL
     public class BLLSettlementDetails
     {
         public BLLSettlementDetails(Model.modUser CurrentUserObj) { }
+        public string GetDataCategory() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSettlementDetails(string tcDateCategory, System.DateTime tdTransactionDate, string tcSegment) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSettlementDetails(string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -525,10 +559,24 @@ namespace BLL
         public Model.clsZipFile createjvformat(System.Collections.Generic.List<Model.ScReciptImport> mList2, string tcxmlfilename, string tcFilepath, string tcJvseriescode, string tcDebitac, string tcNarration1, string tcNarration2, string tcNarration3, string tcNarration4, System.DateTime tdJvdate, double tnAmmount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class BllAutoReconciliation
+    {
+        public BllAutoReconciliation(Model.modUser CurrentUserObj) { }
+        public string createReceiptImportFile(string fileName, string bankCode, string bankRecoType, System.DateTime shortDate, System.DateTime workingDate, int tnPurpose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getBankCodeDetails(string bankRecoType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetBankRecoDetails(Model.AutoBankRecoParam autoBankParam, string bankRecoType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getJvDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getPayoutDateLimit(string exchangeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<DateTime> InsertReconcileRecords(string fileName, string bankCode, string bankRecoType, int tnIgnorecheck, int naspuniqueid) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile JvSaveDetails(string FileName, string JvSeries, System.DateTime JvDate, string JvNumber, string JvExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class BllManualReconciliation
     {
         public BllManualReconciliation(Model.modUser CurrentUserObj) { }
+        public clsZipFile getBankDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientSec(string tcBankCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetMannualRecoDetails(Model.MannualBankRecoParam MannualBankParam, string tcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMonthYearDetails(int tnStartYear, int tnEndYear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveMannualRecoDetails(string tcBankrecoxmlfile, string vBankCode, System.DateTime vClearenceDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -557,6 +605,26 @@ namespace BLL
         public Model.clsZipFile Exportsierra(System.DateTime tdStartdate, System.DateTime tdEndDate, int tnDatasessionid, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcOffsetaccount, int tnProductcode, string tcProducttype, string tcBackend, string tcXmlFilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class balLiquidation
+    {
+        public balLiquidation(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile DeleteFooterDetail(string lcLayoutCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetFooterDetail(string lcLayoutCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetLayoutName() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetLiqLayoutDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetLiqLetterExtraDetails(System.DateTime tdStartDate, string tcLetterName, string tcUserState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveFooterDetail(Model.Liquidation LiquidationSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateFooterDetail(Model.Liquidation LiquidationSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllAMLProfileMaster
+    {
+        public bllAMLProfileMaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getAMLDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetbllAMLLoad(System.Nullable<int> RecordNum, bool AllRecords, string tcCalledFor, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetbllAMLProfileOpr(Model.GetAMLProfileCode vAMLParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllAccountGroup
     {
         public bllAccountGroup(Model.modUser CurrentUserObj) { }
@@ -583,8 +651,18 @@ namespace BLL
     public class bllActualProLoss
     {
         public bllActualProLoss(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile BusinessVolume(string tcExchangeString, string tcProductString, int tnEntrireDate, System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile DosBusinessVolume(int tnEntireexchange, int tnEntireProduct, string tcProductCode, string tcProdDesc, string tcExchangecode, int tnEntrireDate, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getActualProfitLoss(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmfilter, System.DateTime tdMarketdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDosActualProfitLoss(int tnAngleselection, int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, int tnFirmselection, string tcFirmfilter, int tnFileType, int tncopies, string tcfilename, string OptionType, string tcReportOutput, System.DateTime tdMarketdate, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getInstitutionalMArketDiffr(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndsettlement, float tnEntrireDate, System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllAdditionalInform
+    {
+        public bllAdditionalInform(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getAdditionalInformation(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getKRAAdditionalGrid() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAnalystMaster
@@ -643,10 +721,14 @@ namespace BLL
         public Model.clsZipFile getAuditClientDpAccounts(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditClientList(int tnAngleselection, string tcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditClientMaster(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getAuditCollateralDetails(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname, int tnCollType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getAuditDeliveryDtls(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditDemat(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcAccountFilter, int tnIgnoreacctopname, int tnAcctorOperator, string tcExchangefilter, string tcBooktypefilter, string tcSettlementfilter, string tcOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getAuditFatcaDetails(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditFirmBehaviour(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcAccountcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditFrontEndLimit(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, int tnIgnoreacctopname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditHavala(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getAuditJobbingDtls(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnAcctorOperator, string tcAccountcode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditJournal(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, int tnOperator, string tcOperatorCode, int tnVoucher, string tcVoucherFrom, string tcVoucherTo, int tnVoucherDate, int tnSortingFilter, string tcOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditLockTable(System.DateTime tdAuditstartdate, System.DateTime tdAuditenddate, string tcAccountcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditMasterDtls() { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -668,6 +750,7 @@ namespace BLL
         public bllAuditBranchMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getAuditBranchMaster(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, int tnSelectioncriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAuditReceiptRequest(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOperator, int tnEntireOperator) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getAuditTransactionChanges(System.DateTime vAuditStartDate, System.DateTime vAuditEndDate, int vOperator, string vAccountFilter, int vIgnoreAcctOpnName, int vAcctorOperator, string vExchangeFilter, string vBookTypeFilter, string vSettlementFilter, string vOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAuditClientBrokerage
@@ -692,11 +775,36 @@ namespace BLL
         public string SaveAutobentransfer(string tcXmlFilename, System.DateTime tdTransactiondate, string ExchBooktypeFilter, int tnPledgetransfer, string tcPledgeedpcode, string tcPledgeedpid, string tcEntrydoneat, int tnPoaaccounttransfer) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllAutoBrTransTransfer
+    {
+        public bllAutoBrTransTransfer(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile CheckActiveInactiveClients(string Clientcode, string Calledfrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile fngetclientnetrate(string lcFileName, string ReplaceCode, int ReplaceProdcutCode, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getBrTrnClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string tcOption, System.DateTime tdTransactiondate, string lcFilter, int tnRecalculatebrokerage, Model.ModAutoBrTransTransfer loRow) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getOFSTrntrfdet(System.Collections.Generic.List<Model.getSettlementMaster> mList, System.DateTime tdTransactiondate, string tcClientcode, string tcScripcode, string tcBuysell, string tcAllocationmethod) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getTransactionDataforBrTransfer(string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcTerminalfilter, int tnInstitutionalmarker, string tcProductfilter, string tcTransactiontype, string tcTerminalcodefilter, string tchecklockstatus, string tcTradenumber, string tcTradesource, string tcCpCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setClienttradesforbrtrf(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateClDailytranedit(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcXmlfile, string tcTrantype, string tcClearexchcode, string tcClearbooktypecode, int tnClearsettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateOfsTrftran(System.Collections.Generic.List<Model.getSettlementMaster> mList, string tcXmlfile, string tcClientcode, string tcScripcode, System.DateTime tdTrandate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllAutoCshBnk
+    {
+        public bllAutoCshBnk(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile fnClientValidate(string p_str, string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getChequeDetails(string tcAcCode, string tcCheque, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getClientDetails(int tnRowHandle, string tcClientCode, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientFilter(int tnCorrelate, string tcSeriesBrCode, string tcSearchFilter, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile UpdateAutoCashBank(string p_ComionStr, string p_LoginDet, string p_Str, ref string p_msg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllAutoDematModification
     {
         public bllAutoDematModification(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DirectClientDetails(string tcClientCode, string tcDircCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DpCodedpIDDepository(string tcClientCode, string tcDpCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getAutoDematModiCllist(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getParticularClientDetails(int vAngle, string vClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string setClienttradesforModi(string lcFileName, string lcDematOptionType, string lcDematTransactionType, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -730,7 +838,24 @@ namespace BLL
     public class bllBackOffice
     {
         public bllBackOffice(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getBackOfficeI(string tcClientCode, string tcClientName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBackOfficeII(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBackOfficeIII(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBasicDataIV(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBrokerage(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientStatus(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getGenOptionI(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getGenOptionII(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getGenOptionIII(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getGenOptionIV(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getGenOptionV(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getGenOptionVI(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getJointHolder(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getReferenceMaster(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getSmsInfo(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getUccDetails(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getUserDefine(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getUserDefineDetailII(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBankMaster
@@ -785,7 +910,16 @@ namespace BLL
     public class bllBasketBreakup
     {
         public bllBasketBreakup(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getArbitrialCloseOut(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstArbitrialCloseOut) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetAuditNotionalMF(System.DateTime tdFromDate, System.DateTime tdToDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBasketBreakup(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, System.DateTime OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBranchCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCommodityDelivery(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public int getHavalaCopy(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, ref string message) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getNoDmtDelivery(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstNoDmtDelivery, System.DateTime tdTransDate, ref string message) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getProductStockMovement(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstProductStockMovement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getShortageTradeFile(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstShortageTrade) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetSolvazaScrip(System.DateTime tdFromDate, System.DateTime tdToDate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBenToClient
@@ -795,6 +929,13 @@ namespace BLL
         public Model.clsZipFile bentocliformula(System.DateTime tdFinupto, short tnIncludefobal, System.DateTime tdEffectivedate, int tnIgnorefirmnumber, int tnProductselection, int tnProductcode, int tnClearbalance, System.DateTime tdHoldingupto, double tnHaircut, System.DateTime tdPoadate, System.DateTime tdPayoutdate, string tcXmlFile, string tcReqXmlfile, string tcDematdetails, int tnIgnorevalfactor, double tnIgnoreamount, double tnStockholddr, string tcFirmFilter, bool tlRequested, string ExcelFileName, int tnExcludeMutualfund, int tnPoaEffectivedate, System.DateTime tdPoaEffectivedate, int tnIncludemargin, int tnIncludecollateral, int tnAddPurchasehaircut, int tnExcludespanfortimes, int tnOnlyFinance, int tnIgnorepursales, int tnValfactorfirst, int tnTransfermodeclearance, System.DateTime tdSpandate, bool tnCusaccount, string lcOptionName, int tnAscendingorder, int tnchkExcludeSEBIMTFLedger, int tnIncludecashmargin) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string bentocliinsert(string tcExchcode, string tcBooktypecode, int tnSettlement, System.DateTime tdExecutiondate, string tcReasonfortransfer, System.DateTime tdTransferdate, string tcXmlFile, int tnMarformula, string tcOption, System.DateTime tdTodaydate, bool tlGeneratepledgerequest, bool tlGenerateonlyotp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile bentoclimarginformula(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnLoginfirm, string tcSeries, int tnClitypeusd, int tnProdtypeusd, int tnBdrcodeusd, int tnClicatusd, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdCommoditydate, string tcComFirmnumber, double tnSchemeper, int tnDelayedpaycharges, int tnDpcharges, System.DateTime tdDpstartdate, System.DateTime tdDpenddate, double tnBentopoolcharge, double tnIntercharge, double tnOffmarket, System.DateTime tdMarketdate, int tnInpercentage, int tnBothside, int tnPerscriponlyonce, string tcDematfilter, int tnIgnoremaxlogic, int tnExcludepoa, string tcXmlFile, string tcReqXmlfile, bool tlRequested, string ExcelFileName, int tnSpanchargecode, int tnFuturereceipt, int tnExcludeSuspendedscrip, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, int tnTransfermodeclearance, int tnIgnorecusaaccount, int tnage, int tnIgnorePOAValuation, int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreFundedstocks, int tnExcludeSebimtfledgerbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllBeneficaryCharges
+    {
+        public bllBeneficaryCharges(Model.modUser CurrentUserObj) { }
+        public string bllBenChargesFill(string pOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile BookTypeCode(string ExchCode, string FirmNumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBeneficiaryDivAllocation
@@ -912,7 +1053,16 @@ namespace BLL
         public Model.clsZipFile getBonusallcdet(System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcExchange, string tcBooktypecode, int tnSettlement, string tcscripcode, int tnStartratio, int tnEndration, System.DateTime tdUptodt, int tnAvoidfraction, string strOption, bool tlAllocatebyqty, bool tlPoastock, int tnPoolaccount, System.DateTime tdStartdate, System.DateTime tdEnddate, System.Collections.Generic.List<Model.ScripDataSC> mScriplist, bool tbOnlyPOA, int tnAngleselection, bool tlOnlyPool) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getLiquidbees(string tcXmlfilename, string tcExchange, string tcBooktypecode, int tnSettlement, string tcScripcode, System.DateTime tdUptodt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMasterdetforBonus() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getScripDemerger(System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcScripcode, string tcExchange, string tcBooktypecode, int tnSettlement, System.DateTime tdUptodt, bool tlMaincompanyclosure, bool tlPoastock, bool tlOnlyPOA) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getScripDemergerSave(System.DateTime tdUpdate, string tcExchcode, string tcBooktypecode, string tcTranBooktypecode, int tnSettlement, string tcScripcode, string tcXmlfile, int tnMaincompanyclose, string tcPOABooktypecode, bool tlPoastock, System.DateTime tdEntrydate, bool tlOnlyPoastock, int tnOpensettlement, System.DateTime tdPOADate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Object saveLiquidbees(string tcXmlfile, string tcExchcode, string tcBooktypecode, int tnSettlement, System.DateTime tdUpdate, string tcScripcode, string tcTranBooktypecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllBranchCTCLlimit
+    {
+        public bllBranchCTCLlimit(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExProcBranchCTCLimit(BranchCTCLimitParam vGetProcBranchCTCLimit, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBranchCTCLimit(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBranchMaster
@@ -957,6 +1107,27 @@ namespace BLL
         public Model.clsZipFile InsertBrokTypeData(string tcfilename, string flag, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllBrokerageSharing
+    {
+        public bllBrokerageSharing(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetBrokerageSharingBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetBrokerageSharingUpdate(Model.BrokerageSharingMasterParam vBrokerageSharingMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetBrokerageSharingView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosBrokerageSharing(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getNRIFileExpClient(bool llUCCCategory, string tcFilterString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllBrokerageVariation
+    {
+        public bllBrokerageVariation(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getBrokCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientBrokDetails(Model.modBrokerageVariation param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getExtraChargesCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getproductCode(string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveBrokVariatn(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveExtraVariatn(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllBusinessIntel
     {
         public bllBusinessIntel(Model.modUser CurrentUserObj) { }
@@ -965,7 +1136,11 @@ namespace BLL
         public Model.clsZipFile getPledgeCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPledgeDetails(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPledgeDtlsDosfile(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, string tcFileName, int tnCopies, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getUnMarkPledgeStock(string tcPledgeCode, string tcScripCode, string tcincludemarginacc, string tcclearbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveData(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, double tnBrFund, double tnStockValue, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveModifyPledgeeCode(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveUnMarkPledgeStock(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string submodifyPledge(List<modUnMkPledgeStk> lstsubmodifypledge) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBuyInReversal
@@ -1035,8 +1210,15 @@ namespace BLL
     public class bllCashBankPayDetails
     {
         public bllCashBankPayDetails(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile CashBankProcedure(Model.CashBankParam vCashBankParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile fnVoucherClientValidate(string p_str, ref string p_msg, ref string lcCode, ref string AccBankDet, ref string GSTDet, bool VouIncFirst, string Mode, int ApplyGST, string ServiceSate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCashBankEdit(string vVoucherNO, string Mode, string tcFinyear, ref string vCBDetail, ref string ContraDetail, ref string CheckerMaker, string p6) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCashBankPayDetails(string vOpt, string Mode, ref string vCBDetail, ref bool AllowSplJv, ref string BankBalance, ref string DefBranch) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getJournalEdit(string vVoucherNO, string Mode, string InvoiceNo, string tcFinyear, ref string vJVDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getLastChqNoWithDRCR(string AccountCode, string SeriesCode, ref int LastChqNo, ref string BankBalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string JournalProcedure(Model.JournalParam vJournalParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Personalbalance(string vClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string showCash(string tcCashbankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCashBankRegi
@@ -1065,7 +1247,9 @@ namespace BLL
         public Model.clsZipFile GetCashCompanyMasterDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetCashCompanyMasterUpdate(Model.CashCompanyMasterParam vCashCompanyMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCashCompanyMasterView(out int vCount, out int SearchRecNo, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCashCompanyMasterView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref int SearchRecNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosCashCompanyMaster(out string p_OutputType, string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosCashCompanyMaster(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchCashCompanyMaster(string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchCashCompanyMaster(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1121,6 +1305,13 @@ namespace BLL
         public Model.clsZipFile getCategoryDetails(string Option, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertUpdateAppPerson(int Noptionprovider, string Cregionhead, string Crmchead, string Cceohead, string Cstockhead, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertUpdateChqRetMaster(string returncode, string statusI, string statusII, string statusIII, string Finalstatus, int DefaultStatus, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllChExecDate
+    {
+        public bllChExecDate(Model.modUser CurrentUserObj) { }
+        public string GetChangeExecdateDet(string tcDepository, string tcExchangecode, int tnEntireserialno, long tnStartserialno, long tnEndserialno, System.DateTime tdOldExecutiondate, int tnOnlybentoclient, int tnPledgeinstruction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveChangeExecDate(System.DateTime tdNewExecutiondate, string FileName, int tnPledgeinstruction, string tcOptionType, string tcCurrentstatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCheckSettingOption
@@ -1209,6 +1400,12 @@ namespace BLL
         public Model.clsZipFile Olebilldisplay(int tnEntireexchange, string tcExchangecode, int tnEntirebooktype, string tcBooktypecode, int tnStartsettlement, int tnEndSettlement, int tnIgnorefirmnumber, int tnAngleselection, int tnDatasessionid, string tcBackend, string tcDbfalias, string tcMainstring, int tnIgnoreexchange, bool tlJustdownload, bool tlFullscripname, string tcClientcode, string tcOperationtype, string tcFirmValue, out double BillZoomTotalDr, out double BillZoomTotalCr, out string BillZoomTotalNet, out string BookTypeName, out System.DateTime SettlementDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllClientCommItemModification
+    {
+        public bllClientCommItemModification(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetClientCommId(System.Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, ref int vCount, ref string[] p4) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllClientControl
     {
         public bllClientControl(Model.modUser CurrentUserObj) { }
@@ -1238,6 +1435,7 @@ namespace BLL
     public class bllClientInformation
     {
         public bllClientInformation(Model.modUser CurrentUserObj) { }
+        public string CheckDuplicateValue(string vDuplicateValue, string vCheckFor) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ClientMasterUpdate(string FileName, string UserAction, Boolean IsInstitutionMaster) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBankandDpDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBenMasterDetail(string cdpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1281,6 +1479,8 @@ namespace BLL
         public Model.clsZipFile getSearchClientDtls(string lcfilter, string SingleClData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSegmentProductDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSmsUserDefineDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getUserdefinedModirec(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile UpdateCluserdefined(string tcClientcode, Model.UserdefinedDetailsSC mUserDefine) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientMasterBrokerage
@@ -1296,14 +1496,27 @@ namespace BLL
     {
         public bllClientOpeningDate(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientOpeningDate(System.DateTime ldStartDate, System.DateTime ldEndDate, string lcStatus, bool p3) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDormantSuspensionDetail(Model.DormantSuspensionDetail DormantSuspansionParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNavDetails(System.DateTime tdStartDate, System.DateTime tdEndDate, int tnOnlyTdaybalance, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetProbablespanDetails(System.DateTime tdStartdate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetRMClientDetails(string tcStatus, string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertNavDetails(System.Collections.Generic.List<Model.NAVRateUpdateSC> lstNav) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllClientQuery
+    {
+        public bllClientQuery(Model.modUser CurrentUserObj) { }
+        public void ClientQuerySave(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientQryIndDet(string OptName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientQueryDetails(string countryname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Data.DataTable getQueryDetailstbl(byte[] listObj, int nchkbranch, string tcBranchcode, int nchkclientcode, string ctxtFromClient, string ctxtToClient, string cFirmnumber, int tnEntireZone, string tcZonefilter, int tnEntireregion, string tcRegionfilter, string tcImportclientlist, int tnEntireDate, System.DateTime lcStartDate, System.DateTime lcEndDate, string Option, ref string[] FileList, int tnEntirefamily, string tcStartfamilycode, string tcEndFamilycode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getQueryDetailsTest() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientRiskTemplate
     {
         public bllClientRiskTemplate(Model.modUser CurrentUserObj) { }
+        public string getClientriskData(bool RecAddClient, int tnIgnoreswprovider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskDetails(System.Nullable<int> RecordNum, bool AllRecords, ref int count, bool RecAddClient) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskDetailsBrowse() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskTemplate(out int count, System.Nullable<int> RecordNum, bool AllRecords, out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1332,7 +1545,12 @@ namespace BLL
     {
         public bllClientScripBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientScripBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientScripBrokerageUpdate(Model.ClientScripBrokerageParam vClientScripBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientScripBrokerageView(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcScripCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientScripCompany(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientScripnName(string tcSearchType, string tcSearchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosClientScripBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SearchClientScripBrokerage(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientSpanMargin
@@ -1358,10 +1576,25 @@ namespace BLL
         public string ImportJvProcess(Model.JvImportparam vJvImportparam, ref Model.clsZipFile SaveFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllClientdpidmaster
+    {
+        public bllClientdpidmaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetClientDMaster(string dpid) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientDPDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string cclientcode, ref int vCount, ref string[] p4) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDematDetails(string lcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetdpidDetails(Model.ClientmasterSplitdpid vAddressParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getdpSearchMaster(int tnAngleselection, string lcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllCmsBank
     {
         public bllCmsBank(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile CMSBankData(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionName, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string DataModifyOperation(Model.modCMSBank mParams, string UserAction, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBankCodeDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCMSBank(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionName, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCmsBankDetails(Model.FullIntroducerMaster vExchParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCMSBankExcel(int? vRecordnumber, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCodeChange
@@ -1386,6 +1619,7 @@ namespace BLL
         public Model.clsZipFile GetCommoditySpecificExtraDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetCommoditySpecificUpdate(Model.CommoditySpecificParam vCommoditySpecificParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCommoditySpecificView(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCommoditySpecificView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCommodityTurnOver
@@ -1395,6 +1629,7 @@ namespace BLL
         public Model.clsZipFile GetCommodityTurnOverExtraDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetCommodityTurnOverUpdate(Model.CommodityTurnOverParam vCommodityTurnOverParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCommodityTurnOverView(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCommodityTurnOverView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCompBookTyp
@@ -1414,6 +1649,14 @@ namespace BLL
     {
         public bllConfirmStatement(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getConfirmStatementDosFile(string ClientCode, Model.NotionalPrfLossFilterCriteria objNotionalPrfLossFilterCriteria, Model.ConfirmStateFilterCriteria objConfirmStateFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllConsolidatedScripBrokerage
+    {
+        public bllConsolidatedScripBrokerage(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetConsolidatedScripBrkBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetConsolidatedScripBrokerageUpdate(Model.ConsolidatedScripBrkParam vConsolidatedScripBrkParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetConsolidatedScripView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllContractControl
@@ -1494,11 +1737,31 @@ namespace BLL
         public Model.clsZipFile GetCreditDetailsMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllCtclTerminalMaster
+    {
+        public bllCtclTerminalMaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile CtclTermMappingUpdate(string tcOptionType, string tcExchange, string tcTerminal, string tcTerminalID, string tcDealercode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetbllCtclTerminalLoad(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientListSearch(int angle, string str2) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientName(GetCtclTerminalMaster client) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCTCLDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCTCLTerminalOprbll(Model.GetCtclTerminalMaster vCTCLParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getWholeCTCLDetailsbll(string tcOptionName, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllCustodialMarkUnmark
     {
         public bllCustodialMarkUnmark(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getCustodialMarkupdetails(Model.modCustodialMarkUnmarkparam param, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveCustodialMark(System.Collections.Generic.List<Model.MarkUnmarkDetails> listMarkUnmark, Model.modCustodialMarkUnmarkparam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllCustodian
+    {
+        public bllCustodian(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExProcCustdionMast(Model.CustodianParam vGetProcCustodianParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientList(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getCustodian(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCustodianDVPTradeBreakup
@@ -1571,9 +1834,16 @@ namespace BLL
     public class bllDelSebiPayout
     {
         public bllDelSebiPayout(Model.modUser CurrentUserObj) { }
+        public string CompanyIssueDetails(System.Collections.Generic.List<Model.ScripIssueSizeSC> lstCompIssueDet, string tcExchangeCode, string tcMainfilename, long lnFilesize) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile companyIssueSizeforNSE(string tcfilename, string tcExchangeCode, string tcMainfilename, long lnFilesize) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile FOGetExchList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<string> GetClientAnnexure(string tcExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetFOContractMultiplier(string tcfilename, string tcExchangecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSebiMtfdata(string tcExchange, string tcfilename, string tcOperation, out string cMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertSebiPayout(Model.DelSebiPayout listSeb) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<string> RoleCheck(ref string tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile UpdateCheckSQL(int CheckAccountGroup, int CheckAccount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateFirmName(string tcoldfirmname, string tcnewfirmname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDeleteDematDetail
@@ -1586,20 +1856,31 @@ namespace BLL
         public string updateLockUnlock(string tcLockUnlockfile, int chkDinCrit, System.DateTime dtCBRec, System.DateTime dtCBPay, System.DateTime DtJouEntry) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllDeleteStockTransfer
+    {
+        public bllDeleteStockTransfer(Model.modUser CurrentUserObj) { }
+        public bool getDeleteStockTransfer(int nAngleselection, string cDematsettlementfilter, System.DateTime dStartdate, System.DateTime dEnddate, string cScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setDeleteStockTransfer(string cTradexmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllDeliveryBrokerage
     {
         public bllDeliveryBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDeliveryBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, string tcCalledFor, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetDeliveryBrokerageUpdate(Model.DeliveryBrokerageParam vDeliveryBrokerageParam, string UserAction, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDeliveryBrokerageView(out int vCount, out double vMaxBrok, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDeliveryBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosDeliveryBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosDeliveryBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDeliveryRequest
     {
         public bllDeliveryRequest(Model.modUser CurrentUserObj) { }
+        public string getBranchList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClient(out string ClientExistMessage, out string TransDateCheck, string ClientCode, string BranchCode, string OptionCalled) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClient(string ClientCode, string BranchCode, string OptionCalled, ref string ClientExistMessage, ref string TransDateCheck) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientList(string ClientName, string BranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDeliveryRequest(string ClientCode, System.DateTime transactiondate, string PanNumber, int tnEntirerefno, string tcReferencenumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDPCodes(string ClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.String InsertUpdateDeliveryRequest(byte[] deliveryParameter, Model.DeliveryRequestEntity deliveryRequest) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1622,11 +1903,32 @@ namespace BLL
         public Model.clsZipFile SavePayoutupload(string tcSource, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcDepository, System.DateTime tdTransactiondate, string tcPayoutxmlfile, int tnHoldalwaysclear, System.DateTime tdPayoutdate, string tcDematdetails, System.DateTime tdDeliveryoutdate, bool tlDirectupload, int tnBlockrecord) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllDematShareDeletion
+    {
+        public bllDematShareDeletion(Model.modUser CurrentUserObj) { }
+        public string CheckSettlementLockForDelete(System.Collections.Generic.List<Model.getSettlementMaster> tcSettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDematTransactionData(string tcDematsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcMethod, string tcTrantype, string tcDepository, string tcExcashsettlementfilter, string tchecklockstatus, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getPhysicalSharesForDelete(string tcPhysicalsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SavePooltoPooltransfer(string tcXmlFilename, System.DateTime tdExecutiondate, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setDelteFileName(string lcFileName, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setPhysicaltradesfordelete(string tcXmlFilename, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllDematshareInOutEdit
+    {
+        public bllDematshareInOutEdit(Model.modUser CurrentUserObj) { }
+        public string getDematShareEditionDet(Model.modDematshareInOutEdit param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDematShareEditionDetZoom(Model.DematshareInOutEditDet listDematEditition) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveDematShareEditionDet(Model.DematshareInOutEditDet listDematEdititionparam, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listDematEditition, Model.modDematshareInOutEdit param, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listdeleteditems) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllDerivativeMVM
     {
         public bllDerivativeMVM(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetbllDerivativeMVMLoad(System.Nullable<int> RecordNum, bool AllRecords, string OptionName, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMVMDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getSecurityName(string SecurityCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTelnoFen(string SearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetDerivativeMVMMarginOpr(string exchange, string securitycode, System.DateTime appdate, double margin, double AdditionalLong, double AdditionalShort, double SpecialLong, double SpecialShort, System.DateTime ExpiryDate, double ctxtASMmar, string OptionName, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1643,6 +1945,15 @@ namespace BLL
         public string SetbllDerivativeMarketOpr(string icinternalcode, string icscripname, string icscripcode, string icdemat, string icinstrutype, int inmultiplier, System.DateTime idexpirydate, int infoperiod, string iccashsearchcode, int inbaseunit, string icunitofmeasurement, string icunitoftrading, long intradeablelot, double inpricenumerator, double inpricedenominator, double inGeneralnumerator, double inGeneraldenominator, string icBloombergcode, string icCusipcode, string icSeedolcode, string icReuterscode, int inCommodityT2T, string icExcludeSTT, string icExchstockdetail, int inRssFee, int inagricommodity, string icnowcommoditygroup, int inphysical, string icshortscripname, string icexchangetoken, string icclearingcode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllDigitalContract
+    {
+        public bllDigitalContract(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile DigtalContract(System.Collections.Generic.List<Model.DigitalContract> _DigCont) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile DigtalContractSave(System.Collections.Generic.List<Model.DigitalContract> _DigCont) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getDigitalContract(string Clientcode, System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDigitalContractClient(System.DateTime StartDate, System.DateTime EndDate, string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllDigitallySignedReports
     {
         public bllDigitallySignedReports(Model.modUser CurrentUserObj) { }
@@ -1655,8 +1966,13 @@ namespace BLL
     public class bllDirectClientMaster
     {
         public bllDirectClientMaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExProcDirectClientMast(Model.DirectClientMParam vGetProcsDirectclientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDiectDPmaster(string DPMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDirectClientMasterDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosDirectClientMaster(out string p_OutputType, string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosDirectClientMaster(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetInstitutionalClient(string ClientMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetMainClient(string ClientMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDirectPayout
@@ -1682,12 +1998,16 @@ namespace BLL
     public class bllDpMaster
     {
         public bllDpMaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetBrokerAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetBrokerDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBrokerDetails(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDiectDPmaster(string DPMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDpDetails(string tcMainString, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpLookupDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDpMaster(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptiontype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInternalCode(string InternalCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateBrokerMaster(Model.Paramaters.DpMasterParam vDpMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateDpMaster(DpMasterParam vDpMaster, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1703,6 +2023,12 @@ namespace BLL
         public bllEarlyPayIn(Model.modUser CurrentUserObj) { }
         public List<clsZipFile> ExportEarlyPayin(string tcXmlfile, string tcDpCode, int tnSpeedeformat, int tnActualpayin, int tnDirectexport, System.DateTime tdExecutiondate, int tnNsdledpm, string tcDepository, int tnTransnet, System.DateTime tdPreviousexecutiondate, bool tlPrincipaltoearlypayin, string tcTransfercriteria, int tnPrefixformat, string tcTransferreasoncode, string tcTransferreason, int tnPhysicaltransfer, int tnEasiformat, int tnDailyscripmaster, System.DateTime tdTransactiondate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetNotionalfile(string filename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllEffLedgerBal
+    {
+        public bllEffLedgerBal(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile EffectiveLedgerBal(string ClientCode, int lnSegment, string Segment, System.DateTime TransDate, int lnExportclearbalance, int lnForthadddr, string tcOption, string tcMainstring, int tnEntirecompanies, ref string tcFileName, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllElearning
@@ -1725,6 +2051,13 @@ namespace BLL
         public bllEmailLogReg(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile dosEmailLogReg(Model.modSMSDetailReportparam vmodSMSDetailReportparam, ref string p_opType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getEmailregister(Model.modSMSDetailReportparam vmodSMSDetailReportparam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllEmployerMaster
+    {
+        public bllEmployerMaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExProcEmpMast(Model.EmployerParam vGetProcEmpParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getEmployer(ref string[] RoleButtonArrey, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllExcWiseSetupParam
@@ -1797,6 +2130,7 @@ namespace BLL
         public bllFTDealerMasterExport(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ExportClientAsianFiles(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBTSTDetails(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDealerclmapping(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFTDealerMasters() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1818,7 +2152,13 @@ namespace BLL
     public class bllFamilyMaster
     {
         public bllFamilyMaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetBlankFamilySegmentActivation() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getfamily(string tcMainString, int tnAngleSelection, string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetFamilyDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string vFamilyCode, bool IsLoadCountry, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getfamilyMasterSearch(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetFamilyOtherDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetFamilySegmentActivation(string vFamilyCode, int p1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SetFamilyDetails(Model.FullFamilyMaster vFamilyParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllFinanceDematConfirmation
@@ -1880,6 +2220,7 @@ namespace BLL
         public bllForm10DBVerification(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetFirmChangeAmountHistory(string FirmNumber, string FinancialYear, string SecondFimrnumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmMaster(out Model.clsZipFile ScripExcep, string lcException) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string LASClientAutoMarkup(string FirmNumber, string FinancialYear, string SecondFimrnumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile VerifyDetails(Model.Form10DBVerificationRequestSC objVerificationReq) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1890,6 +2231,12 @@ namespace BLL
         public Model.clsZipFile getChargesUpdateGrid(string lcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetGlobalChargesDetails(System.Nullable<int> RecordNum, bool AllRecords, string lcClientCode, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetGlobalChargesUpdate(Model.getglobalcharges vGlobalParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllGraphicalRepresentation
+    {
+        public bllGraphicalRepresentation(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getFirmTurnplusbrok(int tnAngleselection, int tnEntireExchange, string tcExchangeCode, int tnEntireBookType, string tcBookTypeCode, int tnStartSettlement, int tnEndSettlement, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnIgnorefirmnumber, string tcFirmFilter, int tnEntireproduct, string tcProductfilter, int tnTurnonStrike, string tcOptionType, ref string tcXMLFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllGroupMenuRoleUser
@@ -1923,7 +2270,10 @@ namespace BLL
         public string AddHirerchyMaster(Model.ModHirerchyMaster param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetHierarchyDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string OptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetHirerchyDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetStateAccDetails(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, string tcOptionName, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetStateGstAccDet(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile HierarchyExcelDet(string tcSearchKey, string tcsubstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveStateGstAcc(Model.modStateGstAcc param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllHoldingStatement
@@ -1931,6 +2281,14 @@ namespace BLL
         public bllHoldingStatement(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DematTransactionReconciliation(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBeneficiaryfilter, string tcScripfilter, string tcDematfilter, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetHoldingStatementDetails(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBeneficiaryfilter, string tcScripfilter, int tnIncludenotionalentries, int tnAngleSelection, string tcClientfilter, int tnchkIncomplete, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllHolidayMaster
+    {
+        public bllHolidayMaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetHoliday(int? RecordNum, bool AllRecords, string cALLEDfOR, string OptionName, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getHolidayDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SetHoliday(System.DateTime HoliDate, string HoliDesc, string HoliMarket, string UserAction, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllIBTLookup
@@ -1994,6 +2352,7 @@ namespace BLL
     {
         public bllImportHairCut(Model.modUser CurrentUserObj) { }
         public string CheckTradeRole(string strRoleName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Exportpaymentreverse(string tcPaymentfile, string tcDebitAc, string tcJvseriescode, string tcReceiptseriescode, System.DateTime tdTransactiondate, System.DateTime tdJvdate, string tcJvnarrationcode, string tcJvnarration1, string tcJvnarration2, string tcJvnarration3, string tcJvnarration4, System.DateTime tdRecdate, string tcRecNarrationcode, string tcRecnarration1, string tcRecnarration2, string tcRecnarration3, string tcRecnarration4) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Ftodinvar(string tcFilename, string tcOperation, double tnAddpercentage, int tnAddVarToCurrent) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getARBDLConversion(string tcFilename, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, string tcFiletoimport, System.DateTime tdPayoutDate, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public List<Model.clsZipFile> getArbitrageClients(int tnAngleSelection, System.DateTime tdCloseoutdate, string tcFohavingfilter, string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2007,6 +2366,7 @@ namespace BLL
         public Model.clsZipFile getImportEKYC(Model.getEKYCImport vgetEKYCImport, string tcModified, string tcCalledFrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetImportHairCut(string tcFilename, string tcExchange, DateTime tdTransactionDate, int tnImpTZScrip, string lcmainfilename, int tnApprovedScrip, int tnmutualver, int inapplytopledgescrips) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getImpotSpiceReversal(string tcFilename, string tcOptionType, string tcExchange, string tcOperation, string tcSegmentPer, long tnSpanShot, DateTime tdTransDt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetMasterDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMemberShipCode(string tcExchange, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getNSEPrnFile(string tcFilename, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string tcBooktype, string tcExchangeOperation, string tcFiletype, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, string tcCdslFiletoimport, string tcNsdlFiletoImport, ref Model.clsZipFile vFileDetail, System.DateTime tdPayoutdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getNSESqOffConversion(string tcFilename, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string tcBooktype, string tcExchangeOperation, int tnCreditcloseout, ref string tcFileimport, ref Model.clsZipFile vFileDetail, int tnIgnoreStt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2015,6 +2375,8 @@ namespace BLL
         public Model.clsZipFile getRCBDLConversion(string tcFilename, string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, string tcFiletoimport, ref Model.clsZipFile vFileDetail, System.DateTime tdPayoutdate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSeriesBankDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Omnenowderivativesbanned(string tcMarketfile, string tcBannedfile, string tcOperation, ref string tcBannedscrips, System.DateTime tdTransactiondate, ref string tcUnbannedscrips, bool tlOmnesysfile, string tcExchangecode, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ReversePaymentdet(string tcPaymentfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile UpdateReversalPayReq(string tcPaymentreversal) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllImportMarginStatement
@@ -2064,6 +2426,7 @@ namespace BLL
     {
         public bllInstitutionalsumm(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile Checkinstclient(string tcclientcode, string tcExch, string tcFamilyfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExContractPrint(System.Collections.Generic.List<Model.Institutionalsumm> _ListContract, System.DateTime tdTrandate, int tnInstrateupdate, string tcOutput, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcScripfilter, int tnPrintbouncedcontract, string tcClientfilter, int tnOnlyfailures, int tnSortorder, int tnNewFormat, int tnUseStrikeprice, string tcOptionname, ref string lcXmlFile, bool tblasttradedt, int tnNoofCopies, int tnGSTContract, string tcBuysellindicator, int tnEnableclearcorp, int tnentireproduct, int tnproductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExecuteProcFoRestoremarket(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcClientcode, string tcScripcode, string tcBuySell, int tninstitutionmarker, double tnStrikePrice, string tcOptiontype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExProcCashRestoremarket(string tcExchcode, string tcBooktype, string tcBooktypecode, int tnVallan, string tcClientcode, string tcScripcode, string tcBuySell, int tninstitutionlot, int tninstitutionmarker, int tnBlockdeal, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExProcCashTurnbrok(string tcExchcode, string tcBooktype, string tcBooktypecode, int tnVallan, System.DateTime tdTrandate, int tnOptionpremiumcheck, int tnIgnorecustodiantrad, int tnManualoverride, int tnOnlyInst, int tnOnlyFamily, string tcStartfamily, int tnOnlyClient, string tcStartClient, int tnOnlyScrip, string tcStartscrip, int tnInstitutionalmarket, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2071,24 +2434,40 @@ namespace BLL
         public string ExProcinstunmark(System.Collections.Generic.List<Model.Institutionalsumm> mTradeList) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExProcTurnbrokrestoremktproc(string tcOption, string tcxmlfile, System.DateTime tdTrandate, int tnOptionpremiumcheck, int tnIgnorecustodiantrad, int tnManualoverride, int tnOnlyInst, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBatch() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBlockOmgeoCl(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, ref string tcBlockOmgeo, ref Model.clsZipFile vFileDetail, int tnBlockfile, int tnMenuUniqueID, string tcCashsettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBse6a7afile(string tcExchangecode, string tcBooktypecode, int tnSettlement, System.DateTime tdtrandate, string tcExchangeOperation, string tcOddlotbooktypecode, int tnOddlotsettlement, string tcResponsefile, out string tcBSE6a7afile, out Model.clsZipFile vFileDetail, bool IsZoomCall, string[] tcZoomMenuDetails, string tcT1booktypecode, int tnT1Settlement, string tcOddlotT1booktypecode, int tnT1OddlotSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBulkbrokeragedet(string tcXmlfilename, double tnBrokerage, string tcBroktype, string tcOptionname, string tcBrokcode, System.DateTime tdTransactiondate, bool tlProductchange, int tnProductcode, bool tlCashSegment, bool tlClientcodechange, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<string> getCheckrole(string tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlist() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public int GetContractCancel(System.Collections.Generic.List<Model.Institutionalsumm> mcontractCancelled, int tnZoomMenuUniqueID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getCumuClienttraddet(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstmark, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Getcustmrkup(string tcClientfilter, System.DateTime tdTransactiondate, string tcCashclientfilter, string tcTrantype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Getdefaultdownload() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFilepath(string tcfinancialyear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmbehaviour() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<string> getGstvalues(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getinstfamily(string tcExchgroupvallan, System.DateTime tdTransactiondate, string tcFamily, string lcOption, string lcClientlistoption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInstitutionalsumm(string tcExchangecode, string tcBooktype, int tnSettlement, string tcClientfilter, System.DateTime tdTransactiondate, int tnPrintbouncecontract, int tnOnlyfailures, bool tlContbillcombile, string tcExchoperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, int tnstartcontractno, int tnendcontractno, int tnIgnoresubbrok, int tnIgnoreeconfirmation, int tnIgnorefamily, string tcSaudatype, string tcOptionname, int tnTurnoverautorein, int tnRunTurnbrokonrefresh, string tcBooktypecode, int tnManualoverride) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInstnetrate(string tcExchangecode, string tcBooktypecode, string tcNewClientCode, string tcScripCode, string tcBuySell, double tnMarket, int tnQuantity, System.DateTime tdtrandate, int tnProduct) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getLotbrok(string tcXmlfile, double tnBrokerageamount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetOmgeoBreak(string tcExchangecode, string tcBookType, string tcBooktypecode, int tnSettlement, System.DateTime TdTrandate, string tcFilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetOmgeolevelrecdetails(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getorderandtrade(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstMark, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getorderwisedet(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstitutionallot, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, out string tcXMLFileName, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProduct() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetSTClient(string tcCashsettlementfilter, string tcExCashsettlementfilter, string tcClientfilter, System.DateTime tdTransactiondate, string tcFileformat, int tnBatchno, string tcExportforprovider, string tcfilepathforFT, string tcfilepathforNSDL, string tcfilepathforNSEIT, bool tbCashsegment, System.Collections.Generic.List<Model.Institutionalsumm> mlist, ref int tnFTcount, ref int tnNSDLcount, ref int tnNSEITcount, ref Model.clsZipFile tcFTfilename, ref Model.clsZipFile tcNSDLfilename, ref Model.clsZipFile tcNSEITfilename, int tnSinglestp, int tnNewformat) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string setLotbrok(string tcXmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateBulkbrokerage(string tcXmlfilename, System.DateTime tdTransactiondate, bool tlProductchange, int tnProductcode, bool tlCashSegment, bool tlClientcodechange, string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateOmgeoblock(System.Collections.Generic.List<Model.Institutionalsumm> mList, System.DateTime tdTransactionDate, int tnMenuUniqueID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdtCustMrksum(string tcFilename, string tcSaudaType, System.DateTime TdTrandate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllInstrumentCharges
+    {
+        public bllInstrumentCharges(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetIntruCharge(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile LoadExchInstru() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveInstrumentDetails(Model.modInstruChargesParam modInstruCharge, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllInstrumentMaster
@@ -2097,7 +2476,9 @@ namespace BLL
         public string ExProcInstrumentMast(Model.InstrumentMaterParam vGetProcsInstruMastParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeBounceBoxMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDosInstMast(string tcfilename, int tncopies, int tnFileType, string tcFirmname, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getHSNDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInstrumentDetails(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertHSNDetails(double nHSNCode, double nSACCode, double nCGSTPercent, double nSGSTPercent, double nIGSTPercent, double nUGSTPercent, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertUpdateChqBox(string cboxseries, int nboxfull, int ntotalentriesallowed, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2179,22 +2560,40 @@ namespace BLL
         public Model.clsZipFile getJVSeries(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllJournalVoucher
+    {
+        public bllJournalVoucher(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile FillTotalParam() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ReinitializeJournalVoucher(string VoucherType, string tnReInitilization) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllKRADetails
+    {
+        public bllKRADetails(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getKRALookup() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllLDClassLibrary
     {
         public bllLDClassLibrary(Model.modUser CurrentUserObj) { }
         public string CommonRolesDetails(System.Collections.Generic.List<string> RoleButton, string AddRole, string EditRole, ref string DeleteRole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CommonRolesDetails(string AddRole, string EditRole, string DeleteRole, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string DeleteLayout(Model.LetterLayout layout) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DownloadFileBll(string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void DuplClientChqNo(string CashBank, string ChequeNo, string VoucherNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void DuplicateChequeNo(string CashBank, string ChequeNo, string VoucherNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExecuteGetLayout(string reportCode, string reportName, string cSoftwaretype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ExecuteGetLayoutLetter(string reportCode, string reportName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile FiletoClszip(string mZipFileLocation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAdvanceSelection() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getChartData(string vFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDepository(string Dpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetExchangeDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getExchfilename(string tcExchange, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, int tnSettlement, out string tcFileFormat) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmDetailsBll(out string p_Error, out string p_DllVersion, out string ReportURI, out string ChatURI, out string tcBrokerName, out string RegAdd1, out string RegAdd2, out string RegAdd3, out string CorrAdd1, out string CorrAdd2, out string CorrAdd3, out bool DuplexEnable, out bool MultiLogin, out int NetTCPPort) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getKycDoc(string ClientCode, string FileType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetLayoutStream(string reportCode, string reportName, string cSoftwaretype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetLayoutStreamLetter(string reportCode, string reportName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetNewVersionNo(string vApplicationName, string vVersionFolderName, string DevDllVer, string vCurrentVersionNo, out string vVersionZipName, out int vNoOfFilesInZip) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object getPrintingChargesMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2211,6 +2610,7 @@ namespace BLL
         public void OptionHistoryBase(string vMenuName, string vState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveDefSetting(Model.LayoutSC mParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveLaoyout(string path) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public byte[] SaveLaoyoutGrid(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveMailBody(string MailBody, string reportCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Sebiblocknewpurchase(string tcFirmfilter, string lcXmlFileName, string OptionName, int tnIgnoreprovider, System.DateTime tdFinancedate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateLayout(string path) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2334,6 +2734,14 @@ namespace BLL
         public Model.clsZipFile getMutualTrades(string tcFirmnumber, System.Collections.Generic.List<Model.getSettlementMaster> _objSelectionDetail, System.DateTime ldTransactiondate, string tcImportFile, string tcRedmptionFile, int lnProvisiontrade, int lnallotmenttrade) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllNBFCPoaClientSlipBMast
+    {
+        public bllNBFCPoaClientSlipBMast(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExProcNbfcpoaSlipMast(getNBFCpoaslipParam vGetProcsNbfcpoaParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getNBFCPoaClientSlipBookMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllNBFCValuation
     {
         public bllNBFCValuation(Model.modUser CurrentUserObj) { }
@@ -2341,11 +2749,16 @@ namespace BLL
         public clsZipFile getProductMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getSEBIMTFDetails(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSecExchangecode, string tcSecBooktypecode, int tnSecSettlement, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecBuyExchangecode, string tcSecBuyBooktypecode, int tnSecBuySettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSebiMtfSqrOff(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, System.DateTime tdLedgerdate, int tnOnlyproductcr, string OptionName, int tnMtfvalfactor, double tnManualvalfactor, System.DateTime tdPreviousDt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getSEBQtrlySummary(int tnConsiderassettle, int tnIgnoreinstitution, int tnIgnoreSubbroker, int tnIgnoreclientwithzero) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStrikePriceDtls(string tcExchangeCode, string tcBookType, int tnSettlement, string tcCompCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile MarketRateFile(System.Collections.Generic.List<Model.NBFCValData> lstMisMarketRateData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string NBFCFile(string XmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile NonEligibleScrips(out string tcOutputfile, out Model.clsZipFile vFileDetail, int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, string tcExchangeOperation, int tnOdinfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile NonEligibleScrips(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, string tcExchangeOperation, ref string tcOutputfile, int tnOdinfile, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile RefreshMisMarketRate(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile RefreshNBFCVal(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string RefreshStrikePrice(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, ref string[] RoleButtonArrey, bool tlOptionsatprevclose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveStrikePrice(System.DateTime tdTransactiondate, string tXmlFilename, double tnBonusmultiplier, double tnReductionvalue, string tcExchangeOperation, double tnHavalarate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile setSebiMtfSqrOff(string tcFileName, string tcExchangecode, string tcBooktypecode, string tcExchangeOperation, string tcBooktype, string tcProducttype, System.DateTime tdTransactiondate, int tnSettlement, int tnProductcode, string tcSqExchangecode, string tcSqExchangeOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2369,10 +2782,21 @@ namespace BLL
         public string showDD(string tcAccounttype, string tcCashbankcode, string tcSeriescode, int tnVoucherno, ref string chequeno, ref double cashamount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllNEATreaminal
+    {
+        public bllNEATreaminal(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExProcNeatMast(NEATerminalParam vGetProcNeatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getNEATeminalreg(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllNSEBooktypetransfer
     {
         public bllNSEBooktypetransfer(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile BseAuctionFileTransfer(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcAuctionfile, System.DateTime tdTransactiondate, string tcBooktype, string tcExchangeOperation, int tnCreditcloseout, int tnSelfAuction, int tnAutobreakup, int tnChargeServicetax, int tnAspermarkup, int tnAddDollar, ref System.DateTime opdate, ref string tcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile BseNseScripcreation(string tcBSEFilename, string tcNSEfilename, string OptionName, DateTime dtTransDate, string tcBseNsecombinefile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetAutoStrikemodification(System.DateTime tdTransactiondate, string tcExistingpositionfile, string tcAdjustedpositionfile, string tcSymbol, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcParentbroker) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetObreTroLienDetails(string tcFilename, string OptionName, System.DateTime dtTrans, string tcpledgeedpid, string tcpledgeedpcode, int lnclearingtype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NseAuctionFileTransfer(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcAuctionfile, string tcReportfile, System.DateTime tdTransactiondate, string tcBooktype, string tcExchangeOperation, int tnCreditcloseout, double tnPenaltyamount, int tnCsvfile, int tnFtpfileselection, double tnSttcharges, ref string tcFileName, ref System.DateTime opdate, int tnAddDollar, string tcFobgfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string TransferNSEbooktype(string tcFilename, string tcExch, string tcExchOperation, int tnCorporateaction, string OptionName, string tcBooktype, DateTime dtTrans, ref List<Model.BookTypeTransfer> lstBSEScripDet, string tcSegment) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2391,13 +2815,22 @@ namespace BLL
         public Model.clsZipFile GetFirmNumber() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllNoDeliveryMarking
+    {
+        public bllNoDeliveryMarking(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile NoDelGridData(string ExchBookTypeSettle, int tnAngleSelection, string tcOptionName, System.DateTime vTransactionDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile UpdateDelMark(string NoDelivery, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllNormalBrokerage
     {
         public bllNormalBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDosNormalBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosNormalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNormalBrokerageBrowse(int tnAngelSelection, string tcMainstring, string tcSubstring, string tcOptionType, string tcCalledFor, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetNormalBrokerageUpdate(Model.NormalBrokerageParam vNormalBrokerageParam, string UserAction, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNormalBrokerageView(out int vCount, out double vMaxBrok, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetNormalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNormalInterDepository
@@ -2406,6 +2839,15 @@ namespace BLL
         public string ExportNotionalTransfer(string tcXmlfile, System.DateTime tdExecutiondate, int tnDirectexport, int tnTransnet, int tnSettlementPocket, string tcDepository, string tcOperation, string tcExchangecode, int tnSettlement, string tcGroupCode, string tcDpCode, string tcFiletoimport, out Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getNotionalTransfer(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcRcbdlfile, System.DateTime tdTransactiondate, string tcBooktype, string tcDepository, string tcExchangeOperation, out string tcFiletoimport, int tnDirectpayoutallocation, string tcNsdlbooktype, string tcCdslbooktype, System.DateTime tdExecutiondate, string tcFiletype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getNotionalTransferDosFile(string tcDepository, string tcAddress, string tcDpId, string tcFileName, string tcExchange, string tcBookType, int tnSettlement, string tcCMBPID, System.DateTime tdExecutionDate, string tcOutputFileName, int tnNoOfCopies, int tnExtraBlankLine, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllNotesPrefixMaster
+    {
+        public bllNotesPrefixMaster(Model.modUser CurrentUserObj) { }
+        public string getNotesDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetNotesPrefix(int? RecordNum, bool AllRecords, string tcOptionType, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetSettlementDetails(string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SetNotesPrefix(string exchange, string booktype, string groupcode, int settlement, string billprefix, string contprefix, string deliprefix, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNotionalProfitLossDer
@@ -2448,10 +2890,15 @@ namespace BLL
     public class bllOffsetDrCr
     {
         public bllOffsetDrCr(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ClientDatatable(string ctxtOffsetac, string SubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExchangeMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<Model.clsZipFile> ExecYearSpanreverse(out System.Collections.Generic.List<string> lstError, Model.OffDeCrExeParm vGetOffDeCrExeParm, System.Collections.Generic.List<Model.getSettlementMaster> _lstSettel) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOffsetDrCrDetails(string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.OffDeCrExeParm> Offsetdrcrexepr(System.Collections.Generic.List<Model.OffDeCrExeParm> vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile NilBrokerage(string NilBrokerage1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Offsetdrcrexepr(System.Collections.Generic.List<Model.OffDeCrExeParm> vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SebiMtfOffsetdrcr(Model.OffDeCrExeParm vGetOffDeCrExeParm, ref Model.clsZipFile tcOutputfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SebiMtfOffsetdrcr(out Model.clsZipFile tcOutputfile, Model.OffDeCrExeParm vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SPBulkVouchDel(string tcStarVou, string tcEndVou, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllOnlineOfflineBrokerageSave
@@ -2594,6 +3041,12 @@ namespace BLL
     {
         public bllPaymentDeterminationReport(Model.modUser CurrentUserObj) { }
         public string GetDate(System.DateTime tdTransactiondate, ref string mResult, ref string FOPayindate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> lotrfBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getPayDetLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> listBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.DefaultBankDetails> getRTGSLastCheqNo() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string PaymentDeterminationDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string Paytoreleasenormal(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnLoginfirm, string tcSeries, int tnClitypeusd, int tnProdtypeusd, int tnBdrcodeusd, int tnClicatusd, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdCommoditydate, string tcComFirmnumber, double tnSchemeper, int tnDelayedpaycharges, int tnDpcharges, System.DateTime tdDpstartdate, System.DateTime tdDpenddate, double tnBentopoolcharge, double tnIntercharge, double tnOffmarket, System.DateTime tdMarketdate, int tnInpercentage, int tnBothside, int tnPerscriponlyonce, string tcDematfilter, int tnIgnoremaxlogic, int tnRtgsgeneratechequeno, string tcRtgsseries, int tnExcludepoa, System.Collections.Generic.List<Model.DefaultBankDetails> loDefBank, System.Collections.Generic.List<Model.DefaultBankDetails> loTrsBank, string CsvFileName, int tnOnlyIntraday, int tnSpanchargecode, int tnFuturereceipt, int tnExcludeSuspendedscrip, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, int tnTransfermodeclearance, int tnIgnoreAdhoc, int tnIgnorecusaaccount, int tnage, int tnIgnoreNriclient, int tnIgnorePOAValuation, int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreCashVarmargin, int tnIgnoreFundedstocks, int tnExcludeSebimtfledgerbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile Paytoreleasesave(string tcPayxmlfile, string tcExchangecode, System.DateTime tdVoucherdate, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, int tnRtgsgeneratechequeno, int tnUseCommonsequence, int tnPurpose, bool lbFiltered) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPaymentReqImport
@@ -2614,12 +3067,27 @@ namespace BLL
         public string setPaymentRequestModi(string lcuploadFileName, int ProductCode, string tcEntryDoneAt, string OptionCalled) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllPledgeCharges
+    {
+        public bllPledgeCharges(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExProcPldgeeCharges(Model.WriteOffExProcParam vGetWriteOffExProcExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getPledgeChargesDetail(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllPledgeeMaster
     {
         public bllPledgeeMaster(Model.modUser CurrentUserObj) { }
         public string GetPledgeeDetails(Model.SCGetPledgeeMaster vPledgeeParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPledgeeDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPledgeeMaster(System.Nullable<int> RecordNum, bool AllRecords, string tcCalledFor, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllPoacategory
+    {
+        public bllPoacategory(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExProcPoacatMast(Model.PoacategoryParam vGetProcPoacatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getContentBranchFamily(int? vRecordnumber, bool AllRecords, bool Combo, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getPoacategory(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPoolDetails
@@ -2665,6 +3133,7 @@ namespace BLL
     {
         public bllPostingAccountDetails(Model.modUser CurrentUserObj) { }
         public string GetPostAccountDtlUpdate(Model.PostingAccountDetailSC vPostingAccountDetailSC, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetPostingAccount(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcChargeCode, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPostingAccountDetail(string tcCallModule, out string vCBDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2693,6 +3162,9 @@ namespace BLL
     public class bllPrePrintedChqSetupWin
     {
         public bllPrePrintedChqSetupWin(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile BranchOptProfileUpdate(Model.BranchOperatorProfileParam vBranchOperatorProfileParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBranchOptProfile(string tcOperator, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.getFirmTurnplusbrok> getBrOprProfileBasicDtls() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCBCodeWin() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeSetupWin(string tcBankCode, string tcBranchCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveChequeSetupWin(PrePrintedChqWinSC lst, System.Collections.Generic.List<PrePrintedChqWinSC> lstBank, System.Collections.Generic.List<PrePrintedChqWinSC> lstBranch, bool ChkGlobalSetting) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2722,6 +3194,13 @@ namespace BLL
         public string SetProductMaster(Model.GetProductMaster vProductParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllProspClientMast
+    {
+        public bllProspClientMast(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExProcProsClientMast(Model.ProspClientMastParam vGetProcPrClientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getProspClientDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllQueryFIIConfDetails
     {
         public bllQueryFIIConfDetails(Model.modUser CurrentUserObj) { }
@@ -2740,6 +3219,13 @@ namespace BLL
         public Model.clsZipFile GetRTGSBankMaster(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetRTGSBankMaster(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetRTGSBankMaster(string RTGSBankName, string IFSCCode, string Branch, string City, string State, string RTGSBankAddress, string MICRcode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllRakshakAct
+    {
+        public bllRakshakAct(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getFirmDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SaveRakshakDetails(System.Collections.Generic.List<Model.RakshakActSC> lstRakshak) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllReceiptRequest
@@ -2827,6 +3313,7 @@ namespace BLL
     public class bllRiskProfileMaster
     {
         public bllRiskProfileMaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetRiskProfile(int? RecordNum, bool AllRecords, string tcCalledFor, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getRiskProfileDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetRiskProfile(int RiskProfileCode, double BHairCutlevel1, double BHairCutlevel2, double BHairCutlevel3, double AHairCutlevel1, double AHairCutlevel2, double AHairCutlevel3, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2847,6 +3334,13 @@ namespace BLL
         public Model.clsZipFile getSMSDetails(Model.modSMSDetailReportparam vmodSMSDetailReportparam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllSMSuseddefinedmesseage
+    {
+        public bllSMSuseddefinedmesseage(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getSMSUseddefinedmessage(string OptionTyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SMSuseddefinedSave(string SaveFileName, string OptTyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllSTTAnnexurePrintOut
     {
         public bllSTTAnnexurePrintOut(Model.modUser CurrentUserObj) { }
@@ -2860,6 +3354,22 @@ namespace BLL
         public Model.clsZipFile getScanImageUpload(string Clientcode, string DocumentID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getScanUpload(Model.getClientListCrietria objGetClientListCrietria, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetScanUploadMasters(int tnAngleSelection, string tcMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllScripChargesException
+    {
+        public bllScripChargesException(Model.modUser CurrentUserObj) { }
+        public string GetScripChgsException(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcExchCode, string lcScripCode, System.DateTime ldStart_date, string tcOptionType, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetScripChgsExceptionUpdate(Model.ScripChgsExceptionParam vScripChgsExceptionParam, string UserAction, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SearchScripChgsException(string lcSearchstring, string lcSubString, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllScripSpecificValuation
+    {
+        public bllScripSpecificValuation(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getScripvaluation(Model.ScripSpecificValuationParam param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ImportScripFile(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string Saveclientscripval(System.Collections.Generic.List<Model.ScripValuationGrid> listScrip) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllScripWiseMarkupDelivery
@@ -2880,6 +3390,12 @@ namespace BLL
     {
         public bllSearchDetails(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile CashBankPay(string vFilter, string vBranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllSecondHolder
+    {
+        public bllSecondHolder(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getsecondholder(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSegmentClosure
@@ -2929,6 +3445,15 @@ namespace BLL
         public Model.clsZipFile LD_TradingStatistics(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnDatasessionid, string tcBackend, string tcSegment, string tcMainstring, string tcDatastring, string tcUserid, string tcUserpass, string tcFirmnumber, string tcFinancialyear, string tcColCaption, string tcOperationType, string tcFilePath, int tnAcrosssegment, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Malphodo(int tnDatasessionid, System.DateTime tdTransactiondate, string tcDatacriteria, int tnTotaldays1, int tnTotaldays2, int tnTotaldays3, string tcDbfalias, int tnAngleselection, double tnAmount, string tcBackend, int tnIgnorefirmnumber, string tcMainstring, string tcSubstring, int tnTotaldays4, int tnTotaldays5, int tnTotaldays6, int tnTotaldays7, int tnTotaldays8, int tnTotaldays9, int tnTotaldays10, int tnTotaldays11, int tnTotaldays12, System.DateTime tdMarketDate, System.DateTime tdPoadate, string tcDatastring, string p_UserName, string p_Password, string tcFirmnumber, string tcFinancialyear, int tnAgeingasperLD, string tcOption, string tcBranchcode, string tcProductcode, string tcSegment, string lcXmlFileName, string tcFirmfilter, ref string p_Error, int tnIncludepreviousyear, ref Model.clsZipFile ExportFile, int tnIgnorebounced, int tnSebiAgeing, int tnExcludeInstitution, int tnonlyReconciledentries, int tnTerminalcodejoin, ref Model.clsZipFile GridData, ref string tcCashpayindate, ref string tcFopayindate, int tnIncludesetupaccount, int tnAgeingonTransactiondate, ref string tcSebiageingdate, string tcBeneficiarydpid, string tcBeneficiarydpcode, ref string tcSebiageingdateMalphodo, ref string tcCashpayindateMalphodo, ref string tcFopayindateMalphodo, ref string tcMalphodoExpFile, string tcColumnHeader, string tcClientcode, int tnTplus2days, int tnCreatedate, int tnDefSqOff) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Manualposition(string tcDatacriteria, string tcFirmfilter, System.DateTime tdPoadate, string tcFirstexfile, string tcSecondexfile, string tcExportdatafor, int tnIgnoresales, int tnVarmargin, double tnCreditforsalehaircut, string tcVersioncontrol, int tnDeducttodayqty, int tnStocklogic, int tnCfshaircut, int tnIpaddress, int tnLoginFirm, int tnSoftwareprovider, int tnActiveclients, int tnNricfs, int tnNriclearstocks, int tnIgnorePoabenefitflag, int tnIgnoreprovider, int tnPersonalhaircut, int tnIncludemarginstock, int tnIgnoreSebimtfmarginstock, int tnClearstocksfornonpoa, int tnAboveage, string tcExchangecode, string tcBooktypecode, string tcExchangeoperation, int tnDealermaster, int tnDealerfrontcode, int tnIgnoreofferforbuy, out Model.clsZipFile toGridVal, int tnIgnoreSebimtf) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllSetelmentMaster
+    {
+        public bllSetelmentMaster(Model.modUser CurrentUserObj) { }
+        public clsZipFile ExProcSettleMast(Model.SettelmentParam vGetProcSettleParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getClearingExchdet(string tcExchange, string tcBooktypecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getDosReportSettelmentMaster(string tcExchange, string tcBooktype, int tnFileType, int tncopies, string tcfilename, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getSettelmentMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSettelmentClose
@@ -3038,7 +3563,19 @@ namespace BLL
     {
         public bllSpanPickupMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ChargeCodeSearch(string tcmainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getSpanPickup(string tcChargeCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSpanPickUpDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ModifySpanData(System.Collections.Generic.List<Model.SpanPickup> _lstSpanData, string UserOperation, string oldChargCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SpanPickupData(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SpanPickupExcel(System.Nullable<int> p0, bool p1, ref int vCount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllSpanShortfallMasterDetails
+    {
+        public bllSpanShortfallMasterDetails(Model.modUser CurrentUserObj) { }
+        public string Chargecodedet(string tcChargeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDetail(string tcChargeCode, double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SetSpanshortper(Model.ShortFallMasterSC _List, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSpecialTermsConditionBrokerage
@@ -3107,6 +3644,14 @@ namespace BLL
         public string SetSubGroupMaster(Model.FullFamilyMaster vSubGroupParam, string UserAction, out string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllSubScrpChg
+    {
+        public bllSubScrpChg(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile FillSubscriptionCharges() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getlookup() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetSubScrpCharge(System.DateTime tdTransactiondate, int tnDatasessionid, string tcFilepath, string tcSeriescode, string tcSeriestag, string tcExchcode, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, string tcSpecialjv, string tcOffsetaccount, System.DateTime tdJournaldate, string tcSpecialbooktypecode, int tnSpecialvallan, ref string tcOutputfile, string tcChargesfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllSydaliaWMSReport
     {
         public bllSydaliaWMSReport(Model.modUser CurrentUserObj) { }
@@ -3133,12 +3678,20 @@ namespace BLL
         public Model.clsZipFile getClientNames(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientsForDeletion() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMatchingClientNames(string ClientCode, string FirmNumber, string lcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getrmscatlookup(rmscatlookup rmscat, ref string[] RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getrmschildcat() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSearchWindow(string strFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getTerm(string tcterminalcode, double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey, string tcoptname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalAccCriteria(string strCondition) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDetails(int? vRecordnumber, bool AllRecords, ref int TotalCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDosFile(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, string strExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile insertfiledirect(Model.filedirectory filedirec, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile insertfilefetch(double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey, string CurrCRUDState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertTerminal(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setrmscatlookup(rmscatlookup rmscat, string tcUseraction, List<rmscatlookup> listselected) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setrmschildcat(rmschildcat rmschild, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setTerm(Model.TerminalEntity o, string tcUseraction, string tcoptname, Model.generalsplitmodify splitmodify, Model.LoginMessageMaster _LoginMessageMaster) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateTerminal(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3146,9 +3699,25 @@ namespace BLL
     {
         public bllTerminalBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDosTerminalBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetDosTerminalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetTerminalBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetTerminalBrokerageUpdate(Model.TerminalBrokerageParam vTerminalBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetTerminalBrokerageView(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetTerminalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllThirdHolder
+    {
+        public bllThirdHolder(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getThirdholder(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllTradingmemberMaster
+    {
+        public bllTradingmemberMaster(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile ExProcTradingmemberMast(Model.TradingMemberParam vGetProcsTradingMemParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getTradingmemberMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getTraidingClientDetails(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTransBillDataCheck
@@ -3188,6 +3757,15 @@ namespace BLL
         public string PoaTransferadd(string tcInstructionxmlfile, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveDematReqRegister(string tcDematReqFile, System.DateTime tdTransactiondate, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SavePendingtoInProcess() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string saveSEBIMtfOTP(string cTradexmlfile, string tcMachineIP, string tcDoneAt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllTransactionDeletion
+    {
+        public bllTransactionDeletion(Model.modUser CurrentUserObj) { }
+        public string getClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getTransactionData(string Cashsettlementfilter, string Fosettlementfilter, System.DateTime tdStartdate, string Clientfilter, string Scripfilter, int tnInstitutionalmarker, string Transactiontype, string Excashsettlementfilter, string ExFosettlementfilter, string tchecklockstatus, string tcTradesource) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile setDelteFileName(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTransactions
@@ -3228,7 +3806,10 @@ namespace BLL
     public class bllTurnoverChargesRefund
     {
         public bllTurnoverChargesRefund(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile bllTurnoverChargesRefundFill(string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ChequeBounceChargesDetails(Model.getTurnChargesRefund param, out string tcOutputfile, out Model.clsZipFile lozip, out Model.clsZipFile JvOutFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetProductBrokerage(Model.getTurnChargesRefund TurnChargesRefund) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getTurnChargesRefund(Model.getTurnChargesRefund TurnChargesRefund, ref string tcOutputfile, ref Model.clsZipFile SaveFile, ref string jvSaveFileMsg, ref string jvFileSave, ref string dpFileSave, ref string CsvFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SaveChequeBounceChargesDetails(Model.getTurnChargesRefund param, string tcChequexmlfile, out Model.clsZipFile JvOutFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3267,6 +3848,8 @@ namespace BLL
     public class bllUnMarkBankRecon
     {
         public bllUnMarkBankRecon(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getBankResponse(System.Collections.Generic.List<Model.UnMarkBankReconData> lstBankResponse, ref Model.clsZipFile loOutFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCALTATRAContract(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcScripmasterfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile UnMarkBankRecon(System.Collections.Generic.List<Model.UnMarkBankReconData> lstUnMarkBankReco, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3291,11 +3874,15 @@ namespace BLL
     public class bllUserConfig
     {
         public bllUserConfig(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile GetAllTemplates() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public byte[] GetCompanyMastertDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public byte GetFormDefaultParam(string cOptionName, int nReportCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public byte getUserConfigDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetReportSettings() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.OffDeCrExeParm> getUserConfigDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SendForgetPassword(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom, out string vVerificationCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.Dictionary<string, string> SendOTP(string cUserID, string cFirmNumber, Model.OtpMedium cOtpMedium) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetUserPassword(string cUserID, string cUserName, string cFirmNumber, string cPassword, string cVerificationCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public void UpdateSelectedTemplate(int ID, string lcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void UserConfig(Model.Login.modUserConfig UserConfig1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public modUser WELTEZASingleSign(string Token, string WELTEZAFirmNo, string WELTEZAFayear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -3311,6 +3898,7 @@ namespace BLL
     {
         public bllVoucharSeriesMaster(Model.modUser CurrentUserObj) { }
         public string ExProcVovSeriesMast(Model.GetVoucharSeriesParam vGetProcVovSeriesMastExeParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getVovSeriesMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3378,12 +3966,26 @@ namespace BLL
         public string Bloombergcode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class bllfirstholder
+    {
+        public bllfirstholder(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getfirstholder(string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
+    public class bllgetNorkomMast
+    {
+        public bllgetNorkomMast(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getNorkomMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile LD_GetNorkomMast(int tnEntireDate, int tnEntireModified, System.DateTime tdFromDate, System.DateTime tdToDate, int tnEntireBranch, string tcBrcode, int tnEntireRegion, string tcRegCode, ref string p_Error, ref string tcXmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllmutualfundSM
     {
         public bllmutualfundSM(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getcanaraexport(string tcfilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCanclibank(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getdealerrank(Model.dealerranking vparam, out string lcFilename, out Model.clsZipFile tcdealerfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getMFscripexchange(Model.modmutualfundSM vmutualfsm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllstocklimitviolation

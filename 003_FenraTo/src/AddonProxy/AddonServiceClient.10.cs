@@ -2,6 +2,10 @@ namespace FenraTo.AddonProxy {
     public partial class AddonServiceClient : System.ServiceModel.ClientBase<AddonService>, AddonService {
 
         private sealed partial class ClientDatatableCall {
+            public string SubString;
+            public AddonServiceClient albb;
+            public string ctxtOffsetac;
+            public object userState;
             /// <summary>
             /// This runs on a background thread. TwoTier chooses between calling the business layer
             /// in process with the current user object and a fresh remote service client. Any

@@ -5,6 +5,11 @@ namespace FenraTo.AddonProxy {
     {
         private sealed partial class azg
         {
+            public string FinancialYear;
+            public string FirmNumber;
+            public string SecondFimrnumber;
+            public AddonServiceClient alhr;
+            public object userState;
             /// <summary>
             /// This runs the auto-markup request and then marshals the outcome to the UI thread.
             /// FirmNumber, FinancialYear, SecondFimrnumber and userState come from the other part
@@ -119,9 +124,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alhv.abbu != null)
+                    if (this.Owner.alhv.ShortageTradeFileScCompleted != null)
                     {
-                        this.Owner.alhv.abbu((object) this.Owner.alhv, new ShortageTradeFileScCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alhv.ShortageTradeFileScCompleted((object) this.Owner.alhv, new ShortageTradeFileScCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -172,9 +177,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alhz.abbv != null)
+                    if (this.Owner.alhz.getArbitrialCloseOutCompleted != null)
                     {
-                        this.Owner.alhz.abbv((object) this.Owner.alhz, new getArbitrialCloseOutCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alhz.getArbitrialCloseOutCompleted((object) this.Owner.alhz, new getArbitrialCloseOutCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -223,9 +228,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alid.abbw != null)
+                    if (this.Owner.alid.ExchangeMasterCompleted != null)
                     {
-                        this.Owner.alid.abbw((object) this.Owner.alid, new ExchangeMasterCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alid.ExchangeMasterCompleted((object) this.Owner.alid, new ExchangeMasterCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -275,9 +280,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alih.abbx != null)
+                    if (this.Owner.alih.NilBrokerageCompleted != null)
                     {
-                        this.Owner.alih.abbx((object) this.Owner.alih, new NilBrokerageCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alih.NilBrokerageCompleted((object) this.Owner.alih, new NilBrokerageCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -329,9 +334,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alil.abby != null)
+                    if (this.Owner.alil.JournalVoucherReinitilizeCompleted != null)
                     {
-                        this.Owner.alil.abby((object) this.Owner.alil, new JournalVoucherReinitilizeCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alil.JournalVoucherReinitilizeCompleted((object) this.Owner.alil, new JournalVoucherReinitilizeCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -381,11 +386,11 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alip.abbz != null)
+                    if (this.Owner.alip.GetTotalVoucherCompleted != null)
                     {
                         // The int is boxed into the result array. The event args read it back by
                         // index, so the type must stay int.
-                        this.Owner.alip.abbz((object) this.Owner.alip, new GetTotalVoucherCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alip.GetTotalVoucherCompleted((object) this.Owner.alip, new GetTotalVoucherCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -436,9 +441,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alit.abca != null)
+                    if (this.Owner.alit.GetHavalaCopySCCompleted != null)
                     {
-                        this.Owner.alit.abca((object) this.Owner.alit, new GetHavalaCopySCCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alit.GetHavalaCopySCCompleted((object) this.Owner.alit, new GetHavalaCopySCCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -488,9 +493,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alix.abcb != null)
+                    if (this.Owner.alix.GetCommodityDeliverySCCompleted != null)
                     {
-                        this.Owner.alix.abcb((object) this.Owner.alix, new GetCommodityDeliverySCCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alix.GetCommodityDeliverySCCompleted((object) this.Owner.alix, new GetCommodityDeliverySCCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -540,9 +545,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.aljb.abcc != null)
+                    if (this.Owner.aljb.ProductStockMovementCompleted != null)
                     {
-                        this.Owner.aljb.abcc((object) this.Owner.aljb, new ProductStockMovementCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.aljb.ProductStockMovementCompleted((object) this.Owner.aljb, new ProductStockMovementCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -612,12 +617,12 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.aljf.abce != null)
+                    if (this.Owner.aljf.EffectiveLedgerBalSCCompleted != null)
                     {
                         // The order result, file name, file detail must match how
                         // EffectiveLedgerBalSCCompletedEventArgs indexes its results. Swapping
                         // entries would hand the wrong object to a handler.
-                        this.Owner.aljf.abce((object) this.Owner.aljf, new EffectiveLedgerBalSCCompletedEventArgs(new object[] { this.mResult, this.tcFileName, this.vFileDetail }, this._Exception, false, this.Owner.userState));
+                        this.Owner.aljf.EffectiveLedgerBalSCCompleted((object) this.Owner.aljf, new EffectiveLedgerBalSCCompletedEventArgs(new object[] { this.mResult, this.tcFileName, this.vFileDetail }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -667,11 +672,11 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.aljj.abcf != null)
+                    if (this.Owner.aljj.BankResponseFileSCCompleted != null)
                     {
                         // The result array holds the main result, then the secondary file, in that
                         // order.
-                        this.Owner.aljj.abcf((object) this.Owner.aljj, new BankResponseFileSCCompletedEventArgs(new object[] { this.mResult, this.loOutFile }, this._Exception, false, this.Owner.userState));
+                        this.Owner.aljj.BankResponseFileSCCompleted((object) this.Owner.aljj, new BankResponseFileSCCompletedEventArgs(new object[] { this.mResult, this.loOutFile }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -722,9 +727,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.aljn.abcg != null)
+                    if (this.Owner.aljn.NoDmtDeliverySCCompleted != null)
                     {
-                        this.Owner.aljn.abcg((object) this.Owner.aljn, new NoDmtDeliverySCCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.aljn.NoDmtDeliverySCCompleted((object) this.Owner.aljn, new NoDmtDeliverySCCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -783,12 +788,12 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.aljr.abch != null)
+                    if (this.Owner.aljr.RefreshMisMarketRateScCompleted != null)
                     {
                         // RoleButton is read from the owner at dispatch time, not captured when
                         // the work ran. It therefore reflects the most recent writer of that field
                         // on this client, which may be another request.
-                        this.Owner.aljr.abch((object) this.Owner.aljr, new RefreshMisMarketRateScCompletedEventArgs(new object[] { this.mResult, this.Owner.aljr.RoleButton }, this._Exception, false, this.Owner.userState));
+                        this.Owner.aljr.RefreshMisMarketRateScCompleted((object) this.Owner.aljr, new RefreshMisMarketRateScCompletedEventArgs(new object[] { this.mResult, this.Owner.aljr.RoleButton }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -838,9 +843,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.aljv.abci != null)
+                    if (this.Owner.aljv.SaveMarketRateCompleted != null)
                     {
-                        this.Owner.aljv.abci((object) this.Owner.aljv, new SaveMarketRateCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.aljv.SaveMarketRateCompleted((object) this.Owner.aljv, new SaveMarketRateCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -894,9 +899,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.aljz.abcj != null)
+                    if (this.Owner.aljz.GetCALTATRAContractSpecificationCompleted != null)
                     {
-                        this.Owner.aljz.abcj((object) this.Owner.aljz, new GetCALTATRAContractSpecificationCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.aljz.GetCALTATRAContractSpecificationCompleted((object) this.Owner.aljz, new GetCALTATRAContractSpecificationCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -948,9 +953,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alkd.abck != null)
+                    if (this.Owner.alkd.GetSolvazaScripCompleted != null)
                     {
-                        this.Owner.alkd.abck((object) this.Owner.alkd, new GetSolvazaScripCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alkd.GetSolvazaScripCompleted((object) this.Owner.alkd, new GetSolvazaScripCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -1001,9 +1006,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alkh.abcl != null)
+                    if (this.Owner.alkh.AuditNotionalMFScCompleted != null)
                     {
-                        this.Owner.alkh.abcl((object) this.Owner.alkh, new AuditNotionalMFScCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alkh.AuditNotionalMFScCompleted((object) this.Owner.alkh, new AuditNotionalMFScCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -1052,9 +1057,9 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alkl.abcm != null)
+                    if (this.Owner.alkl.GetBranchDetailsCompleted != null)
                     {
-                        this.Owner.alkl.abcm((object) this.Owner.alkl, new GetBranchDetailsCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alkl.GetBranchDetailsCompleted((object) this.Owner.alkl, new GetBranchDetailsCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -1104,11 +1109,11 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alkp.abcn != null)
+                    if (this.Owner.alkp.SebiMtfOffsetdrcrCompleted != null)
                     {
                         // The output file is packed second, after the main result, to match the
                         // event args' result indexes.
-                        this.Owner.alkp.abcn((object) this.Owner.alkp, new SebiMtfOffsetdrcrCompletedEventArgs(new object[] { this.mResult, this.tcOutputfile }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alkp.SebiMtfOffsetdrcrCompleted((object) this.Owner.alkp, new SebiMtfOffsetdrcrCompletedEventArgs(new object[] { this.mResult, this.tcOutputfile }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }
@@ -1170,14 +1175,14 @@ namespace FenraTo.AddonProxy {
 
                 public void RaiseCompleted()
                 {
-                    if (this.Owner.alkt.abco != null)
+                    if (this.Owner.alkt.getHRTEntryDetailsCompleted != null)
                     {
                         // The event's result array is ordered as result, count, then the owner's
                         // RoleButton list. Because RoleButton lives on the shared client rather
                         // than in this state object, a later request that writes RoleButton before
                         // this callback runs on the dispatcher would change what this event
                         // reports.
-                        this.Owner.alkt.abco((object) this.Owner.alkt, new getHRTEntryDetailsCompletedEventArgs(new object[] { this.mResult, this.vCount, this.Owner.alkt.RoleButton }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alkt.getHRTEntryDetailsCompleted((object) this.Owner.alkt, new getHRTEntryDetailsCompletedEventArgs(new object[] { this.mResult, this.vCount, this.Owner.alkt.RoleButton }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }

@@ -4,6 +4,21 @@ namespace FenraTo.DayToDayProxy
 	public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<DayToDayService>, DayToDayService {
 
 		private sealed partial class bjo {
+			public DayToDayServiceClient amch;
+			public bool tbCashSegment;
+			public string tcBooktypecode;
+			public string tcBuySell;
+			public string tcClientCode;
+			public string tcExchangecode;
+			public string tcMenuOptiontype;
+			public string tcOptiontype;
+			public string tcScripCode;
+			public int tnBlockdeal;
+			public int tnInstmark;
+			public int tnProductcode;
+			public int tnSettlement;
+			public double tnStrikeprice;
+			public object userState;
 			/// <summary>
 			/// Runs one call, either in process through the business layer (TwoTier) or through a
 			/// new service client, and always ends by queuing Raise on the UI dispatcher, whether

@@ -4,6 +4,20 @@ namespace FenraTo.DayToDayProxy {
     public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<DayToDayService>, DayToDayService {
         
         private sealed partial class bwz {
+            public DayToDayServiceClient andb;
+            public string tcCashTransactiontype;
+            public string tcCashhavingfilter;
+            public string tcCashsettlementfilter;
+            public string tcClientfilter;
+            public string tcFoTransactiontype;
+            public string tcFohavingfilter;
+            public string tcFosettlementfilter;
+            public string tcNotionalfilter;
+            public string tcScripfilter;
+            public bool tlIncludebf;
+            public bool tlOptionsatprevclose;
+            public int tnAngleselection;
+            public object userState;
             /// <summary>
             /// Runs on a worker thread: the result or exception is captured into a Completion and
             /// the handler is then raised on the UI thread, so callers never receive an exception
@@ -652,8 +666,8 @@ namespace FenraTo.DayToDayProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if (call.client.abnz != null) {
-                        call.client.abnz.Invoke(call.client, new getSEBQtrlySummaryCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.getSEBQtrlySummaryCompleted != null) {
+                        call.client.getSEBQtrlySummaryCompleted.Invoke(call.client, new getSEBQtrlySummaryCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -692,8 +706,8 @@ namespace FenraTo.DayToDayProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if (call.client.aboa != null) {
-                        call.client.aboa.Invoke(call.client, new getTurnoverChargesDetailsCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.getTurnoverChargesDetailsCompleted != null) {
+                        call.client.getTurnoverChargesDetailsCompleted.Invoke(call.client, new getTurnoverChargesDetailsCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -751,12 +765,12 @@ namespace FenraTo.DayToDayProxy {
                 public string CsvFileName;
                 
                 public void Raise() {
-                    if (call.client.abob != null) {
+                    if (call.client.getTurnoChargesRefundDetailsCompleted != null) {
                         // The args array order (result, output file, saved file, message, then the
                         // remaining file names) must match the property indexes of
                         // getTurnoChargesRefundDetailsCompletedEventArgs; note SaveFile comes
                         // third here although it is second in the ref list.
-                        call.client.abob.Invoke(call.client, new getTurnoChargesRefundDetailsCompletedEventArgs(new object[] { mResult, tcOutputfile, SaveFile, jvSaveFileMsg, jvFileSave, dpFileSave, CsvFileName }, _Exception, false, call.userState));
+                        call.client.getTurnoChargesRefundDetailsCompleted.Invoke(call.client, new getTurnoChargesRefundDetailsCompletedEventArgs(new object[] { mResult, tcOutputfile, SaveFile, jvSaveFileMsg, jvFileSave, dpFileSave, CsvFileName }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -795,8 +809,8 @@ namespace FenraTo.DayToDayProxy {
                 public string mResult;
                 
                 public void Raise() {
-                    if (call.client.aboc != null) {
-                        call.client.aboc.Invoke(call.client, new getProductFOBrokerageCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.getProductFOBrokerageCompleted != null) {
+                        call.client.getProductFOBrokerageCompleted.Invoke(call.client, new getProductFOBrokerageCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }
@@ -833,8 +847,8 @@ namespace FenraTo.DayToDayProxy {
                 public Model.clsZipFile mResult;
                 
                 public void Raise() {
-                    if (call.client.abod != null) {
-                        call.client.abod.Invoke(call.client, new getBranchListCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
+                    if (call.client.getBranchListCompleted != null) {
+                        call.client.getBranchListCompleted.Invoke(call.client, new getBranchListCompletedEventArgs(new object[] { mResult }, _Exception, false, call.userState));
                     }
                 }
             }

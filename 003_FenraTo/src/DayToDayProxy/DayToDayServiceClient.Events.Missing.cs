@@ -2,6 +2,14 @@
 // subscribe to them); declared as the generated client declares its other events.
 namespace FenraTo.DayToDayProxy {
     public partial class DayToDayServiceClient {
+        public event System.EventHandler<getSEBQtrlySummaryCompletedEventArgs> getSEBQtrlySummaryCompleted;
+        
+        public event System.EventHandler<getTurnoverChargesDetailsCompletedEventArgs> getTurnoverChargesDetailsCompleted;
+        
+        public event System.EventHandler<getProductFOBrokerageCompletedEventArgs> getProductFOBrokerageCompleted;
+        
+        public event System.EventHandler<getBranchListCompletedEventArgs> getBranchListCompleted;
+        
         public event System.EventHandler<ExProcTurnbrokrestoremktprocCompletedEventArgs> ExProcTurnbrokrestoremktprocCompleted;
         
         public event System.EventHandler<NonEligibleScripsCompletedEventArgs> NonEligibleScripsCompleted;

@@ -8,6 +8,8 @@ namespace FenraTo.MISReportProxy {
     public partial class MISReportsServiceClient : System.ServiceModel.ClientBase<MISReportsService>, MISReportsService {
         
         private sealed partial class eny {
+            public MISReportsServiceClient asku;
+            public object userState;
             
             internal sealed class enz {
                 

@@ -3,6 +3,9 @@ namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
 
         private sealed partial class ddd {
+            public MasterServiceClient appd;
+            public string lcBankcode;
+            public object userState;
             /// <summary>
             /// Runs on a worker thread. In two-tier mode the local business logic is called
             /// directly; otherwise the remote service is called. Either way the outcome is handed

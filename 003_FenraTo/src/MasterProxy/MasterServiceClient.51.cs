@@ -3,6 +3,13 @@ namespace FenraTo.MasterProxy {
     
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraTo.MasterProxy.MasterService>, FenraTo.MasterProxy.MasterService {
         private sealed partial class dkj {
+            public bool AllRecords;
+            public bool SearchRecord;
+            public MasterServiceClient aqdp;
+            public string lcOownCode;
+            public string tcOptionType;
+            public object userState;
+            public System.Nullable<int> vRecordnumber;
             public void aqdq() {
                 FenraTo.MasterProxy.MasterServiceClient client;
                 // Each call gets its own result holder, so two overlapping calls never share

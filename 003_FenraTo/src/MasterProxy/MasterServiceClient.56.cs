@@ -5,6 +5,10 @@ namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
         
         private sealed partial class LDMain_MasterProxy_MasterServiceClient_GetExcelCmsBankCompletedWrapper {
+            public MasterServiceClient aqrv;
+            public string tcOptionType;
+            public object userState;
+            public System.Nullable<int> vRecordnumber;
             
             /// <summary>
             /// Every wrapper follows the same pattern. It picks the in-process business layer when

@@ -5,6 +5,9 @@ namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
         
         private sealed partial class ChargecodedetCall {
+            public MasterServiceClient asbw;
+            public string tcChargeCode;
+            public object userState;
             /// <summary>
             /// Runs on a worker thread and never throws: any failure from either path is caught and
             /// handed to the completion handler instead.

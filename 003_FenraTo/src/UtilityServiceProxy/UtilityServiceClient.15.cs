@@ -5,6 +5,8 @@ namespace FenraTo.UtilityServiceProxy {
     public partial class UtilityServiceClient : System.ServiceModel.ClientBase<UtilityService>, UtilityService {
 
         private sealed partial class UpdateInterestRateCall {
+            public UtilityServiceClient Client;
+            public object userState;
             /// <summary>
             /// Completion object for the UpdateInterestRate call. It carries the result or the
             /// caught exception back to the UI thread, where Raise turns it into the completion
