@@ -12,7 +12,7 @@ namespace BLL.DayToDay.Demat_Stock_Transfer
     public class bllCustodialTradesPOARequest
     {
         public bllCustodialTradesPOARequest(Model.modUser CurrentUserObj) { }
-        public double CheckLedgerBalance(string cClientCode, bool IsCheckLedgerBalance, string cOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CheckLedgerBalance(string cClientCode, bool IsCheckLedgerBalance, string cOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNonPOABlockFunds() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 

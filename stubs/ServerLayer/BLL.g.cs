@@ -89,10 +89,10 @@ namespace BLL
         public BLLCTCLTerminalBrok(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DosITTurnover(System.DateTime tdStartdate, System.DateTime tdEnddate, int tnFileType, int tnCopies, string tcFilename, string tcOptionType, string tcReportOutput, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChangePymtReqStatus(System.DateTime tdStartdate, System.DateTime tdEnddate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getCtclMaster(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getITTurnoverReport(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCtclMaster(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getITTurnoverReport(System.DateTime tdStartdate, System.DateTime tdEnddate, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMasterDetails(string lcProductFirmFilter, string lcBranchFirmFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveChangePymtReqStatus(string p_Str, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveChangePymtReqStatus(string p_Str, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLCliNonUsingSw
@@ -198,7 +198,7 @@ namespace BLL
     {
         public BLLDalvezoInterface(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DalvezoInterface(string tcFirmNumber, System.DateTime tdStartDate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile ExportDalvezoInterface(string tcFirmNumber, System.DateTime tdStartDate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExportDalvezoInterface(string tcFirmNumber, System.DateTime tdStartDate, System.DateTime tdEndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLDebitCreditNote
@@ -268,7 +268,7 @@ namespace BLL
     {
         public BLLFranchiseeMISRpt(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile Fambreakupbrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string Fambrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Fambrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, double tnFirstbrok, double tnSecondbrok, double tnThirdbrok, double tnFourthbrok, double tnFifthbrok, double tnSixthbrok) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Familycrossmonth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMasterDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Robrokmth(string tcFirmfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcBranchFilter, string tcProductFilter, int tnInclstkprice) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -470,7 +470,7 @@ namespace BLL
     public class BLLSettlementDetails
     {
         public BLLSettlementDetails(Model.modUser CurrentUserObj) { }
-        public string GetDataCategory() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDataCategory() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSettlementDetails(string tcDateCategory, System.DateTime tdTransactionDate, string tcSegment) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSettlementDetails(string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -562,12 +562,12 @@ namespace BLL
     public class BllAutoReconciliation
     {
         public BllAutoReconciliation(Model.modUser CurrentUserObj) { }
-        public string createReceiptImportFile(string fileName, string bankCode, string bankRecoType, System.DateTime shortDate, System.DateTime workingDate, int tnPurpose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile createReceiptImportFile(string fileName, string bankCode, string bankRecoType, System.DateTime shortDate, System.DateTime workingDate, int tnPurpose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getBankCodeDetails(string bankRecoType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetBankRecoDetails(Model.AutoBankRecoParam autoBankParam, string bankRecoType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getJvDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile getPayoutDateLimit(string exchangeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public List<DateTime> InsertReconcileRecords(string fileName, string bankCode, string bankRecoType, int tnIgnorecheck, int naspuniqueid) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public List<DateTime> getPayoutDateLimit(string exchangeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string InsertReconcileRecords(string fileName, string bankCode, string bankRecoType, int tnIgnorecheck, int naspuniqueid) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile JvSaveDetails(string FileName, string JvSeries, System.DateTime JvDate, string JvNumber, string JvExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -608,12 +608,12 @@ namespace BLL
     public class balLiquidation
     {
         public balLiquidation(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile DeleteFooterDetail(string lcLayoutCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string DeleteFooterDetail(string lcLayoutCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFooterDetail(string lcLayoutCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetLayoutName() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetLiqLayoutDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetLiqLetterExtraDetails(System.DateTime tdStartDate, string tcLetterName, string tcUserState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveFooterDetail(Model.Liquidation LiquidationSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetLayoutName() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetLiqLayoutDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetLiqLetterExtraDetails(System.DateTime tdStartDate, string tcLetterName, string tcUserState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveFooterDetail(Model.Liquidation LiquidationSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateFooterDetail(Model.Liquidation LiquidationSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -778,12 +778,12 @@ namespace BLL
     public class bllAutoBrTransTransfer
     {
         public bllAutoBrTransTransfer(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile CheckActiveInactiveClients(string Clientcode, string Calledfrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string CheckActiveInactiveClients(string Clientcode, string Calledfrom) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile fngetclientnetrate(string lcFileName, string ReplaceCode, int ReplaceProdcutCode, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getBrTrnClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string tcOption, System.DateTime tdTransactiondate, string lcFilter, int tnRecalculatebrokerage, Model.ModAutoBrTransTransfer loRow) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getOFSTrntrfdet(System.Collections.Generic.List<Model.getSettlementMaster> mList, System.DateTime tdTransactiondate, string tcClientcode, string tcScripcode, string tcBuysell, string tcAllocationmethod) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getTransactionDataforBrTransfer(string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcTerminalfilter, int tnInstitutionalmarker, string tcProductfilter, string tcTransactiontype, string tcTerminalcodefilter, string tchecklockstatus, string tcTradenumber, string tcTradesource, string tcCpCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setClienttradesforbrtrf(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBrTrnClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string tcOption, System.DateTime tdTransactiondate, string lcFilter, int tnRecalculatebrokerage, Model.ModAutoBrTransTransfer loRow) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getOFSTrntrfdet(System.Collections.Generic.List<Model.getSettlementMaster> mList, System.DateTime tdTransactiondate, string tcClientcode, string tcScripcode, string tcBuysell, string tcAllocationmethod) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getTransactionDataforBrTransfer(string tcCashsettlementfilter, string tcFosettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcTerminalfilter, int tnInstitutionalmarker, string tcProductfilter, string tcTransactiontype, string tcTerminalcodefilter, string tchecklockstatus, string tcTradenumber, string tcTradesource, string tcCpCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string setClienttradesforbrtrf(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateClDailytranedit(string tcExchcode, string tcBooktypecode, int tnSettlement, string tcXmlfile, string tcTrantype, string tcClearexchcode, string tcClearbooktypecode, int tnClearsettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateOfsTrftran(System.Collections.Generic.List<Model.getSettlementMaster> mList, string tcXmlfile, string tcClientcode, string tcScripcode, System.DateTime tdTrandate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -791,12 +791,12 @@ namespace BLL
     public class bllAutoCshBnk
     {
         public bllAutoCshBnk(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile fnClientValidate(string p_str, string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string fnClientValidate(string p_str, string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeDetails(string tcAcCode, string tcCheque, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getClientDetails(int tnRowHandle, string tcClientCode, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientDetails(int tnRowHandle, string tcClientCode, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientFilter(int tnCorrelate, string tcSeriesBrCode, string tcSearchFilter, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile UpdateAutoCashBank(string p_ComionStr, string p_LoginDet, string p_Str, ref string p_msg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateAutoCashBank(string p_ComionStr, string p_LoginDet, string p_Str, ref string p_msg) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllAutoDematModification
@@ -804,7 +804,7 @@ namespace BLL
         public bllAutoDematModification(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DirectClientDetails(string tcClientCode, string tcDircCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DpCodedpIDDepository(string tcClientCode, string tcDpCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getAutoDematModiCllist(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getAutoDematModiCllist(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getParticularClientDetails(int vAngle, string vClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string setClienttradesforModi(string lcFileName, string lcDematOptionType, string lcDematTransactionType, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -915,10 +915,10 @@ namespace BLL
         public Model.clsZipFile getBasketBreakup(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, System.DateTime OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBranchCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCommodityDelivery(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public int getHavalaCopy(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, ref string message) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getHavalaCopy(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstBasketBreakUp, ref string message) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getNoDmtDelivery(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstNoDmtDelivery, System.DateTime tdTransDate, ref string message) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getProductStockMovement(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstProductStockMovement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getShortageTradeFile(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstShortageTrade) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getShortageTradeFile(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstShortageTrade) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSolvazaScrip(System.DateTime tdFromDate, System.DateTime tdToDate, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -934,7 +934,7 @@ namespace BLL
     public class bllBeneficaryCharges
     {
         public bllBeneficaryCharges(Model.modUser CurrentUserObj) { }
-        public string bllBenChargesFill(string pOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile bllBenChargesFill(string pOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile BookTypeCode(string ExchCode, string FirmNumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1053,15 +1053,15 @@ namespace BLL
         public Model.clsZipFile getBonusallcdet(System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcExchange, string tcBooktypecode, int tnSettlement, string tcscripcode, int tnStartratio, int tnEndration, System.DateTime tdUptodt, int tnAvoidfraction, string strOption, bool tlAllocatebyqty, bool tlPoastock, int tnPoolaccount, System.DateTime tdStartdate, System.DateTime tdEnddate, System.Collections.Generic.List<Model.ScripDataSC> mScriplist, bool tbOnlyPOA, int tnAngleselection, bool tlOnlyPool) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getLiquidbees(string tcXmlfilename, string tcExchange, string tcBooktypecode, int tnSettlement, string tcScripcode, System.DateTime tdUptodt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMasterdetforBonus() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getScripDemerger(System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcScripcode, string tcExchange, string tcBooktypecode, int tnSettlement, System.DateTime tdUptodt, bool tlMaincompanyclosure, bool tlPoastock, bool tlOnlyPOA) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getScripDemergerSave(System.DateTime tdUpdate, string tcExchcode, string tcBooktypecode, string tcTranBooktypecode, int tnSettlement, string tcScripcode, string tcXmlfile, int tnMaincompanyclose, string tcPOABooktypecode, bool tlPoastock, System.DateTime tdEntrydate, bool tlOnlyPoastock, int tnOpensettlement, System.DateTime tdPOADate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getScripDemerger(System.Collections.Generic.List<Model.BonusallocationSC> mList, string tcScripcode, string tcExchange, string tcBooktypecode, int tnSettlement, System.DateTime tdUptodt, bool tlMaincompanyclosure, bool tlPoastock, bool tlOnlyPOA) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getScripDemergerSave(System.DateTime tdUpdate, string tcExchcode, string tcBooktypecode, string tcTranBooktypecode, int tnSettlement, string tcScripcode, string tcXmlfile, int tnMaincompanyclose, string tcPOABooktypecode, bool tlPoastock, System.DateTime tdEntrydate, bool tlOnlyPoastock, int tnOpensettlement, System.DateTime tdPOADate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Object saveLiquidbees(string tcXmlfile, string tcExchcode, string tcBooktypecode, int tnSettlement, System.DateTime tdUpdate, string tcScripcode, string tcTranBooktypecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBranchCTCLlimit
     {
         public bllBranchCTCLlimit(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcBranchCTCLimit(BranchCTCLimitParam vGetProcBranchCTCLimit, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcBranchCTCLimit(BranchCTCLimitParam vGetProcBranchCTCLimit, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBranchCTCLimit(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1111,9 +1111,9 @@ namespace BLL
     {
         public bllBrokerageSharing(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetBrokerageSharingBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetBrokerageSharingUpdate(Model.BrokerageSharingMasterParam vBrokerageSharingMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetBrokerageSharingView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDosBrokerageSharing(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetBrokerageSharingUpdate(Model.BrokerageSharingMasterParam vBrokerageSharingMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetBrokerageSharingView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosBrokerageSharing(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getNRIFileExpClient(bool llUCCCategory, string tcFilterString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1138,9 +1138,9 @@ namespace BLL
         public Model.clsZipFile getPledgeDtlsDosfile(System.DateTime tdHoldingupto, System.DateTime tdMarketdate, string tcPledgefilter, int tnEntirebranch, string tcBranchfilter, int tnEntireregion, string tcRegionfilter, int tnEntirezone, string tcZonefilter, string tcFileName, int tnCopies, string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getUnMarkPledgeStock(string tcPledgeCode, string tcScripCode, string tcincludemarginacc, string tcclearbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveData(System.DateTime tdTransdate, System.DateTime tdMarketdate, System.DateTime tdSpandate, double tnfundsrequire, int tnIncludemargin, int tnClearbal, int tnExcludeShort, System.DateTime tcTplus2Date, double tnUptoLedBal, double tnBrFund, double tnStockValue, int tnfutureflag, System.DateTime tdFuturedate, string tcPledgeCode, int tnIncludeCreditor, double tnUptoScripVal, int tnIncludeCashmargin, int tnIncludeExpPayout, string tcDPCode, string tcDpID, string OptionName, string tcNonSebiMTF, int tnPoaProcess, System.DateTime tdPoadate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveModifyPledgeeCode(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveUnMarkPledgeStock(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string submodifyPledge(List<modUnMkPledgeStk> lstsubmodifypledge) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveModifyPledgeeCode(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveUnMarkPledgeStock(List<modUnMkPledgeStk> lstUnMkPledgeStk) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile submodifyPledge(List<modUnMkPledgeStk> lstsubmodifypledge) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllBuyInReversal
@@ -1210,15 +1210,15 @@ namespace BLL
     public class bllCashBankPayDetails
     {
         public bllCashBankPayDetails(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile CashBankProcedure(Model.CashBankParam vCashBankParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile fnVoucherClientValidate(string p_str, ref string p_msg, ref string lcCode, ref string AccBankDet, ref string GSTDet, bool VouIncFirst, string Mode, int ApplyGST, string ServiceSate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string CashBankProcedure(Model.CashBankParam vCashBankParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string fnVoucherClientValidate(string p_str, ref string p_msg, ref string lcCode, ref string AccBankDet, ref string GSTDet, bool VouIncFirst, string Mode, int ApplyGST, string ServiceSate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCashBankEdit(string vVoucherNO, string Mode, string tcFinyear, ref string vCBDetail, ref string ContraDetail, ref string CheckerMaker, string p6) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCashBankPayDetails(string vOpt, string Mode, ref string vCBDetail, ref bool AllowSplJv, ref string BankBalance, ref string DefBranch) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getJournalEdit(string vVoucherNO, string Mode, string InvoiceNo, string tcFinyear, ref string vJVDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getJournalEdit(string vVoucherNO, string Mode, string InvoiceNo, string tcFinyear, ref string vJVDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getLastChqNoWithDRCR(string AccountCode, string SeriesCode, ref int LastChqNo, ref string BankBalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string JournalProcedure(Model.JournalParam vJournalParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Personalbalance(string vClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string showCash(string tcCashbankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public double showCash(string tcCashbankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCashBankRegi
@@ -1247,7 +1247,7 @@ namespace BLL
         public Model.clsZipFile GetCashCompanyMasterDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetCashCompanyMasterUpdate(Model.CashCompanyMasterParam vCashCompanyMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCashCompanyMasterView(out int vCount, out int SearchRecNo, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetCashCompanyMasterView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref int SearchRecNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCashCompanyMasterView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref int SearchRecNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosCashCompanyMaster(out string p_OutputType, string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosCashCompanyMaster(string lcMainString, string tcfilename, int tncopies, int tnFileType, string tcFirmname, string tcOrderBy, string lcStartCode, string lcEndCode, string lcStartName, string lcEndName, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchCashCompanyMaster(string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1310,8 +1310,8 @@ namespace BLL
     public class bllChExecDate
     {
         public bllChExecDate(Model.modUser CurrentUserObj) { }
-        public string GetChangeExecdateDet(string tcDepository, string tcExchangecode, int tnEntireserialno, long tnStartserialno, long tnEndserialno, System.DateTime tdOldExecutiondate, int tnOnlybentoclient, int tnPledgeinstruction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveChangeExecDate(System.DateTime tdNewExecutiondate, string FileName, int tnPledgeinstruction, string tcOptionType, string tcCurrentstatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetChangeExecdateDet(string tcDepository, string tcExchangecode, int tnEntireserialno, long tnStartserialno, long tnEndserialno, System.DateTime tdOldExecutiondate, int tnOnlybentoclient, int tnPledgeinstruction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public bool SaveChangeExecDate(System.DateTime tdNewExecutiondate, string FileName, int tnPledgeinstruction, string tcOptionType, string tcCurrentstatus) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCheckSettingOption
@@ -1479,8 +1479,8 @@ namespace BLL
         public Model.clsZipFile getSearchClientDtls(string lcfilter, string SingleClData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSegmentProductDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSmsUserDefineDetails(int RecordNo, ref string Clientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getUserdefinedModirec(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile UpdateCluserdefined(string tcClientcode, Model.UserdefinedDetailsSC mUserDefine) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getUserdefinedModirec(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateCluserdefined(string tcClientcode, Model.UserdefinedDetailsSC mUserDefine) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientMasterBrokerage
@@ -1516,7 +1516,7 @@ namespace BLL
     public class bllClientRiskTemplate
     {
         public bllClientRiskTemplate(Model.modUser CurrentUserObj) { }
-        public string getClientriskData(bool RecAddClient, int tnIgnoreswprovider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientriskData(bool RecAddClient, int tnIgnoreswprovider) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskDetails(System.Nullable<int> RecordNum, bool AllRecords, ref int count, bool RecAddClient) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskDetailsBrowse() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientRiskTemplate(out int count, System.Nullable<int> RecordNum, bool AllRecords, out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1545,12 +1545,12 @@ namespace BLL
     {
         public bllClientScripBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientScripBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetClientScripBrokerageUpdate(Model.ClientScripBrokerageParam vClientScripBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetClientScripBrokerageUpdate(Model.ClientScripBrokerageParam vClientScripBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientScripBrokerageView(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcScripCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientScripCompany(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientScripnName(string tcSearchType, string tcSearchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDosClientScripBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string SearchClientScripBrokerage(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosClientScripBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile SearchClientScripBrokerage(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllClientSpanMargin
@@ -1594,7 +1594,7 @@ namespace BLL
         public Model.clsZipFile getBankCodeDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCMSBank(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionName, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetCmsBankDetails(Model.FullIntroducerMaster vExchParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCMSBankExcel(int? vRecordnumber, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCMSBankExcel(System.Nullable<int> vRecordnumber, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCodeChange
@@ -1619,7 +1619,7 @@ namespace BLL
         public Model.clsZipFile GetCommoditySpecificExtraDetail() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetCommoditySpecificUpdate(Model.CommoditySpecificParam vCommoditySpecificParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCommoditySpecificView(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetCommoditySpecificView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCommoditySpecificView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCommodityTurnOver
@@ -1655,7 +1655,7 @@ namespace BLL
     {
         public bllConsolidatedScripBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetConsolidatedScripBrkBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetConsolidatedScripBrokerageUpdate(Model.ConsolidatedScripBrkParam vConsolidatedScripBrkParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetConsolidatedScripBrokerageUpdate(Model.ConsolidatedScripBrkParam vConsolidatedScripBrkParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetConsolidatedScripView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1740,13 +1740,13 @@ namespace BLL
     public class bllCtclTerminalMaster
     {
         public bllCtclTerminalMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile CtclTermMappingUpdate(string tcOptionType, string tcExchange, string tcTerminal, string tcTerminalID, string tcDealercode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetbllCtclTerminalLoad(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string CtclTermMappingUpdate(string tcOptionType, string tcExchange, string tcTerminal, string tcTerminalID, string tcDealercode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetbllCtclTerminalLoad(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientListSearch(int angle, string str2) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientName(GetCtclTerminalMaster client) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCTCLDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCTCLTerminalOprbll(Model.GetCtclTerminalMaster vCTCLParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getWholeCTCLDetailsbll(string tcOptionName, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetCTCLTerminalOprbll(Model.GetCtclTerminalMaster vCTCLParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getWholeCTCLDetailsbll(string tcOptionName, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCustodialMarkUnmark
@@ -1759,9 +1759,9 @@ namespace BLL
     public class bllCustodian
     {
         public bllCustodian(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcCustdionMast(Model.CustodianParam vGetProcCustodianParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcCustdionMast(Model.CustodianParam vGetProcCustodianParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientList(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getCustodian(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCustodian(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllCustodianDVPTradeBreakup
@@ -1834,11 +1834,11 @@ namespace BLL
     public class bllDelSebiPayout
     {
         public bllDelSebiPayout(Model.modUser CurrentUserObj) { }
-        public string CompanyIssueDetails(System.Collections.Generic.List<Model.ScripIssueSizeSC> lstCompIssueDet, string tcExchangeCode, string tcMainfilename, long lnFilesize) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile CompanyIssueDetails(System.Collections.Generic.List<Model.ScripIssueSizeSC> lstCompIssueDet, string tcExchangeCode, string tcMainfilename, long lnFilesize) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile companyIssueSizeforNSE(string tcfilename, string tcExchangeCode, string tcMainfilename, long lnFilesize) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile FOGetExchList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<string> GetClientAnnexure(string tcExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetFOContractMultiplier(string tcfilename, string tcExchangecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientAnnexure(string tcExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetFOContractMultiplier(string tcfilename, string tcExchangecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSebiMtfdata(string tcExchange, string tcfilename, string tcOperation, out string cMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertSebiPayout(Model.DelSebiPayout listSeb) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<string> RoleCheck(ref string tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1859,8 +1859,8 @@ namespace BLL
     public class bllDeleteStockTransfer
     {
         public bllDeleteStockTransfer(Model.modUser CurrentUserObj) { }
-        public bool getDeleteStockTransfer(int nAngleselection, string cDematsettlementfilter, System.DateTime dStartdate, System.DateTime dEnddate, string cScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setDeleteStockTransfer(string cTradexmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDeleteStockTransfer(int nAngleselection, string cDematsettlementfilter, System.DateTime dStartdate, System.DateTime dEnddate, string cScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string setDeleteStockTransfer(string cTradexmlfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDeliveryBrokerage
@@ -1871,13 +1871,13 @@ namespace BLL
         public Model.clsZipFile GetDeliveryBrokerageView(out int vCount, out double vMaxBrok, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDeliveryBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosDeliveryBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDosDeliveryBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosDeliveryBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDeliveryRequest
     {
         public bllDeliveryRequest(Model.modUser CurrentUserObj) { }
-        public string getBranchList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBranchList() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClient(out string ClientExistMessage, out string TransDateCheck, string ClientCode, string BranchCode, string OptionCalled) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClient(string ClientCode, string BranchCode, string OptionCalled, ref string ClientExistMessage, ref string TransDateCheck) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientList(string ClientName, string BranchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1909,18 +1909,18 @@ namespace BLL
         public string CheckSettlementLockForDelete(System.Collections.Generic.List<Model.getSettlementMaster> tcSettlementfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter, string OptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDematTransactionData(string tcDematsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter, string tcMethod, string tcTrantype, string tcDepository, string tcExcashsettlementfilter, string tchecklockstatus, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getPhysicalSharesForDelete(string tcPhysicalsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getPhysicalSharesForDelete(string tcPhysicalsettlementfilter, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcClientfilter, string tcScripfilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SavePooltoPooltransfer(string tcXmlFilename, System.DateTime tdExecutiondate, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setDelteFileName(string lcFileName, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setPhysicaltradesfordelete(string tcXmlFilename, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string setDelteFileName(string lcFileName, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string setPhysicaltradesfordelete(string tcXmlFilename, System.DateTime tdTransactionDate, string tcClientCode, string tcScripCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDematshareInOutEdit
     {
         public bllDematshareInOutEdit(Model.modUser CurrentUserObj) { }
-        public string getDematShareEditionDet(Model.modDematshareInOutEdit param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDematShareEditionDet(Model.modDematshareInOutEdit param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDematShareEditionDetZoom(Model.DematshareInOutEditDet listDematEditition) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveDematShareEditionDet(Model.DematshareInOutEditDet listDematEdititionparam, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listDematEditition, Model.modDematshareInOutEdit param, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listdeleteditems) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveDematShareEditionDet(Model.DematshareInOutEditDet listDematEdititionparam, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listDematEditition, Model.modDematshareInOutEdit param, System.Collections.Generic.List<Model.DematshareInOutEditDetZoom> listdeleteditems) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllDerivativeMVM
@@ -1928,7 +1928,7 @@ namespace BLL
         public bllDerivativeMVM(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetbllDerivativeMVMLoad(System.Nullable<int> RecordNum, bool AllRecords, string OptionName, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMVMDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getSecurityName(string SecurityCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getSecurityName(string SecurityCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTelnoFen(string SearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetDerivativeMVMMarginOpr(string exchange, string securitycode, System.DateTime appdate, double margin, double AdditionalLong, double AdditionalShort, double SpecialLong, double SpecialShort, System.DateTime ExpiryDate, double ctxtASMmar, string OptionName, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1950,7 +1950,7 @@ namespace BLL
         public bllDigitalContract(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile DigtalContract(System.Collections.Generic.List<Model.DigitalContract> _DigCont) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DigtalContractSave(System.Collections.Generic.List<Model.DigitalContract> _DigCont) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getDigitalContract(string Clientcode, System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getDigitalContract(string Clientcode, System.DateTime StartDate, System.DateTime EndDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDigitalContractClient(System.DateTime StartDate, System.DateTime EndDate, string tcClientCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1966,11 +1966,11 @@ namespace BLL
     public class bllDirectClientMaster
     {
         public bllDirectClientMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcDirectClientMast(Model.DirectClientMParam vGetProcsDirectclientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDiectDPmaster(string DPMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcDirectClientMast(Model.DirectClientMParam vGetProcsDirectclientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDiectDPmaster(string DPMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getDirectClientMasterDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosDirectClientMaster(out string p_OutputType, string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDosDirectClientMaster(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosDirectClientMaster(string tcfilename, string ctxtAlphaSelFrom, string ctxtAlphaSelTo, string ctxtCompNamFrom, string ctxtCompNamTo, string UDSstr, int tncopies, int tnFileType, int redAlpha, int redRange, int redUds, int chkEntAcc, int chkAlphaSel, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInstitutionalClient(string ClientMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetMainClient(string ClientMainString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2056,8 +2056,8 @@ namespace BLL
     public class bllEmployerMaster
     {
         public bllEmployerMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcEmpMast(Model.EmployerParam vGetProcEmpParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getEmployer(ref string[] RoleButtonArrey, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcEmpMast(Model.EmployerParam vGetProcEmpParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getEmployer(ref string[] RoleButtonArrey, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllExcWiseSetupParam
@@ -2130,7 +2130,7 @@ namespace BLL
         public bllFTDealerMasterExport(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ExportClientAsianFiles(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBTSTDetails(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDealerclmapping(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDealerclmapping(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFTDealerMasters() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2158,7 +2158,7 @@ namespace BLL
         public Model.clsZipFile getfamilyMasterSearch(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFamilyOtherDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFamilySegmentActivation(string vFamilyCode, int p1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SetFamilyDetails(Model.FullFamilyMaster vFamilyParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SetFamilyDetails(Model.FullFamilyMaster vFamilyParam, string UserAction, ref string gMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllFinanceDematConfirmation
@@ -2270,10 +2270,10 @@ namespace BLL
         public string AddHirerchyMaster(Model.ModHirerchyMaster param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetHierarchyDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string OptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetHirerchyDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetStateAccDetails(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, string tcOptionName, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetStateGstAccDet(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetStateAccDetails(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, string tcOptionName, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetStateGstAccDet(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile HierarchyExcelDet(string tcSearchKey, string tcsubstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveStateGstAcc(Model.modStateGstAcc param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveStateGstAcc(Model.modStateGstAcc param) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllHoldingStatement
@@ -2287,8 +2287,8 @@ namespace BLL
     {
         public bllHolidayMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetHoliday(int? RecordNum, bool AllRecords, string cALLEDfOR, string OptionName, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getHolidayDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SetHoliday(System.DateTime HoliDate, string HoliDesc, string HoliMarket, string UserAction, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getHolidayDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SetHoliday(System.DateTime HoliDate, string HoliDesc, string HoliMarket, string UserAction, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllIBTLookup
@@ -2376,7 +2376,7 @@ namespace BLL
         public Model.clsZipFile getSeriesBankDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Omnenowderivativesbanned(string tcMarketfile, string tcBannedfile, string tcOperation, ref string tcBannedscrips, System.DateTime tdTransactiondate, ref string tcUnbannedscrips, bool tlOmnesysfile, string tcExchangecode, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ReversePaymentdet(string tcPaymentfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile UpdateReversalPayReq(string tcPaymentreversal) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateReversalPayReq(string tcPaymentreversal) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllImportMarginStatement
@@ -2440,12 +2440,12 @@ namespace BLL
         public List<string> getCheckrole(string tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlist() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public int GetContractCancel(System.Collections.Generic.List<Model.Institutionalsumm> mcontractCancelled, int tnZoomMenuUniqueID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getCumuClienttraddet(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstmark, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCumuClienttraddet(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcClientCode, string tcScripCode, int tnBlockdeal, int tnInstmark, string tcBuySell, double tnStrikeprice, string tcOptiontype, bool tbCashSegment, string tcMenuOptiontype, int tnProductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Getcustmrkup(string tcClientfilter, System.DateTime tdTransactiondate, string tcCashclientfilter, string tcTrantype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Getdefaultdownload() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFilepath(string tcfinancialyear) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmbehaviour() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<string> getGstvalues(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getGstvalues(string tcClientcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getinstfamily(string tcExchgroupvallan, System.DateTime tdTransactiondate, string tcFamily, string lcOption, string lcClientlistoption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getInstitutionalsumm(string tcExchangecode, string tcBooktype, int tnSettlement, string tcClientfilter, System.DateTime tdTransactiondate, int tnPrintbouncecontract, int tnOnlyfailures, bool tlContbillcombile, string tcExchoperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, int tnstartcontractno, int tnendcontractno, int tnIgnoresubbrok, int tnIgnoreeconfirmation, int tnIgnorefamily, string tcSaudatype, string tcOptionname, int tnTurnoverautorein, int tnRunTurnbrokonrefresh, string tcBooktypecode, int tnManualoverride) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetInstnetrate(string tcExchangecode, string tcBooktypecode, string tcNewClientCode, string tcScripCode, string tcBuySell, double tnMarket, int tnQuantity, System.DateTime tdtrandate, int tnProduct) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2563,8 +2563,8 @@ namespace BLL
     public class bllJournalVoucher
     {
         public bllJournalVoucher(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile FillTotalParam() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string ReinitializeJournalVoucher(string VoucherType, string tnReInitilization) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public int FillTotalParam() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ReinitializeJournalVoucher(string VoucherType, string tnReInitilization) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllKRADetails
@@ -2577,7 +2577,7 @@ namespace BLL
     {
         public bllLDClassLibrary(Model.modUser CurrentUserObj) { }
         public string CommonRolesDetails(System.Collections.Generic.List<string> RoleButton, string AddRole, string EditRole, ref string DeleteRole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile CommonRolesDetails(string AddRole, string EditRole, string DeleteRole, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string CommonRolesDetails(string AddRole, string EditRole, string DeleteRole, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string DeleteLayout(Model.LetterLayout layout) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DownloadFileBll(string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void DuplClientChqNo(string CashBank, string ChequeNo, string VoucherNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2586,14 +2586,14 @@ namespace BLL
         public Model.clsZipFile ExecuteGetLayoutLetter(string reportCode, string reportName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile FiletoClszip(string mZipFileLocation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getAdvanceSelection() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getChartData(string vFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.getFirmTurnplusbrok> getChartData(string vFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientlisttable(int tnAngleselection, int tnDatasessionid, string tcDbfalias, string tcOrdercriteria, string tcMainstring, string tcSubstring, string tcBackend) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getDepository(string Dpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getDepository(string Dpcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetExchangeDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string getExchfilename(string tcExchange, System.DateTime tdTransactiondate, string tcFileType, string tcBooktypecode, string tcBankcode, string tcBankfileformat, int tnSettlement, out string tcFileFormat) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirmDetailsBll(out string p_Error, out string p_DllVersion, out string ReportURI, out string ChatURI, out string tcBrokerName, out string RegAdd1, out string RegAdd2, out string RegAdd3, out string CorrAdd1, out string CorrAdd2, out string CorrAdd3, out bool DuplexEnable, out bool MultiLogin, out int NetTCPPort) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getKycDoc(string ClientCode, string FileType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetLayoutStream(string reportCode, string reportName, string cSoftwaretype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public byte[] GetLayoutStream(string reportCode, string reportName, string cSoftwaretype) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetLayoutStreamLetter(string reportCode, string reportName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetNewVersionNo(string vApplicationName, string vVersionFolderName, string DevDllVer, string vCurrentVersionNo, out string vVersionZipName, out int vNoOfFilesInZip) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public object getPrintingChargesMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2610,7 +2610,7 @@ namespace BLL
         public void OptionHistoryBase(string vMenuName, string vState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveDefSetting(Model.LayoutSC mParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveLaoyout(string path) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public byte[] SaveLaoyoutGrid(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveLaoyoutGrid(string fileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveMailBody(string MailBody, string reportCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Sebiblocknewpurchase(string tcFirmfilter, string lcXmlFileName, string OptionName, int tnIgnoreprovider, System.DateTime tdFinancedate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateLayout(string path) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2737,9 +2737,9 @@ namespace BLL
     public class bllNBFCPoaClientSlipBMast
     {
         public bllNBFCPoaClientSlipBMast(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcNbfcpoaSlipMast(getNBFCpoaslipParam vGetProcsNbfcpoaParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcNbfcpoaSlipMast(getNBFCpoaslipParam vGetProcsNbfcpoaParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientMaster(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getNBFCPoaClientSlipBookMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getNBFCPoaClientSlipBookMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNBFCValuation
@@ -2749,7 +2749,7 @@ namespace BLL
         public clsZipFile getProductMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getSEBIMTFDetails(int tnProductcode, string tcProducttype, DateTime tdTransactiondate, string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcSecExchangecode, string tcSecBooktypecode, int tnSecSettlement, string tcBuyExchangecode, string tcBuyBooktypecode, int tnBuySettlement, string tcSecBuyExchangecode, string tcSecBuyBooktypecode, int tnSecBuySettlement, int tnIgnorePrevioustrades, DateTime tdPreviousdate, int tnPartialsquareoff, string tcT1Booktypecode, int tnT1Settlement, string tcT1SqBooktypecode, int tnT1SqSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSebiMtfSqrOff(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, System.DateTime tdLedgerdate, int tnOnlyproductcr, string OptionName, int tnMtfvalfactor, double tnManualvalfactor, System.DateTime tdPreviousDt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getSEBQtrlySummary(int tnConsiderassettle, int tnIgnoreinstitution, int tnIgnoreSubbroker, int tnIgnoreclientwithzero) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getSEBQtrlySummary(int tnConsiderassettle, int tnIgnoreinstitution, int tnIgnoreSubbroker, int tnIgnoreclientwithzero) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getStrikePriceDtls(string tcExchangeCode, string tcBookType, int tnSettlement, string tcCompCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile MarketRateFile(System.Collections.Generic.List<Model.NBFCValData> lstMisMarketRateData) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string NBFCFile(string XmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2757,8 +2757,8 @@ namespace BLL
         public Model.clsZipFile NonEligibleScrips(int tnProductcode, string tcProducttype, System.DateTime tdTransactiondate, string tcExchangecode, string tcBooktype, string tcBooktypecode, int tnSettlement, string tcExchangeOperation, ref string tcOutputfile, int tnOdinfile, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile RefreshMisMarketRate(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile RefreshNBFCVal(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string RefreshStrikePrice(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, ref string[] RoleButtonArrey, bool tlOptionsatprevclose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SaveStrikePrice(System.DateTime tdTransactiondate, string tXmlFilename, double tnBonusmultiplier, double tnReductionvalue, string tcExchangeOperation, double tnHavalarate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile RefreshStrikePrice(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, ref string[] RoleButtonArrey, bool tlOptionsatprevclose) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SaveStrikePrice(System.DateTime tdTransactiondate, string tXmlFilename, double tnBonusmultiplier, double tnReductionvalue, string tcExchangeOperation, double tnHavalarate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile setSebiMtfSqrOff(string tcFileName, string tcExchangecode, string tcBooktypecode, string tcExchangeOperation, string tcBooktype, string tcProducttype, System.DateTime tdTransactiondate, int tnSettlement, int tnProductcode, string tcSqExchangecode, string tcSqExchangeOperation) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -2785,8 +2785,8 @@ namespace BLL
     public class bllNEATreaminal
     {
         public bllNEATreaminal(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcNeatMast(NEATerminalParam vGetProcNeatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getNEATeminalreg(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcNeatMast(NEATerminalParam vGetProcNeatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getNEATeminalreg(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNSEBooktypetransfer
@@ -2819,7 +2819,7 @@ namespace BLL
     {
         public bllNoDeliveryMarking(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile NoDelGridData(string ExchBookTypeSettle, int tnAngleSelection, string tcOptionName, System.DateTime vTransactionDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile UpdateDelMark(string NoDelivery, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string UpdateDelMark(string NoDelivery, string tcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNormalBrokerage
@@ -2830,7 +2830,7 @@ namespace BLL
         public Model.clsZipFile GetNormalBrokerageBrowse(int tnAngelSelection, string tcMainstring, string tcSubstring, string tcOptionType, string tcCalledFor, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetNormalBrokerageUpdate(Model.NormalBrokerageParam vNormalBrokerageParam, string UserAction, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNormalBrokerageView(out int vCount, out double vMaxBrok, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetNormalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetNormalBrokerageView(System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string lcOptionType, string lcCalledFor, ref int vCount, ref double vMaxBrok, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNormalInterDepository
@@ -2844,10 +2844,10 @@ namespace BLL
     public class bllNotesPrefixMaster
     {
         public bllNotesPrefixMaster(Model.modUser CurrentUserObj) { }
-        public string getNotesDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getNotesDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetNotesPrefix(int? RecordNum, bool AllRecords, string tcOptionType, ref int count, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSettlementDetails(string tcExchangecode, string tcBooktypecode, int tnSettlement) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SetNotesPrefix(string exchange, string booktype, string groupcode, int settlement, string billprefix, string contprefix, string deliprefix, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SetNotesPrefix(string exchange, string booktype, string groupcode, int settlement, string billprefix, string contprefix, string deliprefix, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllNotionalProfitLossDer
@@ -2894,8 +2894,8 @@ namespace BLL
         public Model.clsZipFile ExchangeMaster() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.List<Model.clsZipFile> ExecYearSpanreverse(out System.Collections.Generic.List<string> lstError, Model.OffDeCrExeParm vGetOffDeCrExeParm, System.Collections.Generic.List<Model.getSettlementMaster> _lstSettel) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getOffsetDrCrDetails(string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile NilBrokerage(string NilBrokerage1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Offsetdrcrexepr(System.Collections.Generic.List<Model.OffDeCrExeParm> vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string NilBrokerage(string NilBrokerage1) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.OffDeCrExeParm> Offsetdrcrexepr(System.Collections.Generic.List<Model.OffDeCrExeParm> vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SebiMtfOffsetdrcr(Model.OffDeCrExeParm vGetOffDeCrExeParm, ref Model.clsZipFile tcOutputfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SebiMtfOffsetdrcr(out Model.clsZipFile tcOutputfile, Model.OffDeCrExeParm vGetOffDeCrExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SPBulkVouchDel(string tcStarVou, string tcEndVou, string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3041,11 +3041,11 @@ namespace BLL
     {
         public bllPaymentDeterminationReport(Model.modUser CurrentUserObj) { }
         public string GetDate(System.DateTime tdTransactiondate, ref string mResult, ref string FOPayindate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> lotrfBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<Model.DefaultBankDetails> getLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> lotrfBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getPayDetLastChqNo(System.Collections.Generic.List<Model.DefaultBankDetails> listBank) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.DefaultBankDetails> getRTGSLastCheqNo() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string PaymentDeterminationDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string Paytoreleasenormal(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnLoginfirm, string tcSeries, int tnClitypeusd, int tnProdtypeusd, int tnBdrcodeusd, int tnClicatusd, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdCommoditydate, string tcComFirmnumber, double tnSchemeper, int tnDelayedpaycharges, int tnDpcharges, System.DateTime tdDpstartdate, System.DateTime tdDpenddate, double tnBentopoolcharge, double tnIntercharge, double tnOffmarket, System.DateTime tdMarketdate, int tnInpercentage, int tnBothside, int tnPerscriponlyonce, string tcDematfilter, int tnIgnoremaxlogic, int tnRtgsgeneratechequeno, string tcRtgsseries, int tnExcludepoa, System.Collections.Generic.List<Model.DefaultBankDetails> loDefBank, System.Collections.Generic.List<Model.DefaultBankDetails> loTrsBank, string CsvFileName, int tnOnlyIntraday, int tnSpanchargecode, int tnFuturereceipt, int tnExcludeSuspendedscrip, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, int tnTransfermodeclearance, int tnIgnoreAdhoc, int tnIgnorecusaaccount, int tnage, int tnIgnoreNriclient, int tnIgnorePOAValuation, int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreCashVarmargin, int tnIgnoreFundedstocks, int tnExcludeSebimtfledgerbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string getRTGSLastCheqNo() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile PaymentDeterminationDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile Paytoreleasenormal(string tcBackend, int tnDatasessionid, string tcDbfalias, double tnHaircut, System.DateTime tdStartdate, double tnlosspercentage, double tnProfitpercentage, int tnExcludevb, int tnAngleselection, System.DateTime tdCashpayindate, System.DateTime tdFopayindate, string tcMainstring, string tcSubstring, bool tlCategoryclient, int tnIgnorespan, int tnClearbalance, double tnOssalesper, int tnClearStocks, string tcFirmFilter, string tcExchangeFilter, string tcDatacriteria, string tcFirmnumber, int tnBalancemargin, int tnProductgroup, int tnLoginfirm, string tcSeries, int tnClitypeusd, int tnProdtypeusd, int tnBdrcodeusd, int tnClicatusd, int tnChargeInterest, int tnCreditInterest, System.DateTime tdIntstartdate, System.DateTime tdIntenddate, int tnExcludefo, int tnSetoff, string tcExchangecode, double tnChargeabove, int tnIncludemargin, System.DateTime tdCommoditydate, string tcComFirmnumber, double tnSchemeper, int tnDelayedpaycharges, int tnDpcharges, System.DateTime tdDpstartdate, System.DateTime tdDpenddate, double tnBentopoolcharge, double tnIntercharge, double tnOffmarket, System.DateTime tdMarketdate, int tnInpercentage, int tnBothside, int tnPerscriponlyonce, string tcDematfilter, int tnIgnoremaxlogic, int tnRtgsgeneratechequeno, string tcRtgsseries, int tnExcludepoa, System.Collections.Generic.List<Model.DefaultBankDetails> loDefBank, System.Collections.Generic.List<Model.DefaultBankDetails> loTrsBank, string CsvFileName, int tnOnlyIntraday, int tnSpanchargecode, int tnFuturereceipt, int tnExcludeSuspendedscrip, System.DateTime tdSpandate, int tnIgnorePoabenefitflag, int tnTransfermodeclearance, int tnIgnoreAdhoc, int tnIgnorecusaaccount, int tnage, int tnIgnoreNriclient, int tnIgnorePOAValuation, int tnDeducttodayqty, System.DateTime tdPoadate, int tnIgnoreCashVarmargin, int tnIgnoreFundedstocks, int tnExcludeSebimtfledgerbalance) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile Paytoreleasesave(string tcPayxmlfile, string tcExchangecode, System.DateTime tdVoucherdate, string tcNarrationline1, string tcNarrationline2, string tcNarrationline3, string tcNarrationline4, int tnRtgsgeneratechequeno, int tnUseCommonsequence, int tnPurpose, bool lbFiltered) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3071,7 +3071,7 @@ namespace BLL
     {
         public bllPledgeCharges(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile ExProcPldgeeCharges(Model.WriteOffExProcParam vGetWriteOffExProcExeParm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getPledgeChargesDetail(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getPledgeChargesDetail(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPledgeeMaster
@@ -3085,9 +3085,9 @@ namespace BLL
     public class bllPoacategory
     {
         public bllPoacategory(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcPoacatMast(Model.PoacategoryParam vGetProcPoacatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getContentBranchFamily(int? vRecordnumber, bool AllRecords, bool Combo, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getPoacategory(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcPoacatMast(Model.PoacategoryParam vGetProcPoacatParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getContentBranchFamily(int? vRecordnumber, bool AllRecords, bool Combo, ref int Count) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getPoacategory(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPoolDetails
@@ -3133,7 +3133,7 @@ namespace BLL
     {
         public bllPostingAccountDetails(Model.modUser CurrentUserObj) { }
         public string GetPostAccountDtlUpdate(Model.PostingAccountDetailSC vPostingAccountDetailSC, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetPostingAccount(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcChargeCode, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetPostingAccount(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcChargeCode, string lcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetPostingAccountDetail(string tcCallModule, out string vCBDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3162,9 +3162,9 @@ namespace BLL
     public class bllPrePrintedChqSetupWin
     {
         public bllPrePrintedChqSetupWin(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile BranchOptProfileUpdate(Model.BranchOperatorProfileParam vBranchOperatorProfileParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string BranchOptProfileUpdate(Model.BranchOperatorProfileParam vBranchOperatorProfileParam) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBranchOptProfile(string tcOperator, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.getFirmTurnplusbrok> getBrOprProfileBasicDtls() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBrOprProfileBasicDtls() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCBCodeWin() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeSetupWin(string tcBankCode, string tcBranchCode, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SaveChequeSetupWin(PrePrintedChqWinSC lst, System.Collections.Generic.List<PrePrintedChqWinSC> lstBank, System.Collections.Generic.List<PrePrintedChqWinSC> lstBranch, bool ChkGlobalSetting) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3197,8 +3197,8 @@ namespace BLL
     public class bllProspClientMast
     {
         public bllProspClientMast(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcProsClientMast(Model.ProspClientMastParam vGetProcPrClientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getProspClientDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcProsClientMast(Model.ProspClientMastParam vGetProcPrClientParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getProspClientDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllQueryFIIConfDetails
@@ -3338,7 +3338,7 @@ namespace BLL
     {
         public bllSMSuseddefinedmesseage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getSMSUseddefinedmessage(string OptionTyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile SMSuseddefinedSave(string SaveFileName, string OptTyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string SMSuseddefinedSave(string SaveFileName, string OptTyp) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllSTTAnnexurePrintOut
@@ -3359,8 +3359,8 @@ namespace BLL
     public class bllScripChargesException
     {
         public bllScripChargesException(Model.modUser CurrentUserObj) { }
-        public string GetScripChgsException(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcExchCode, string lcScripCode, System.DateTime ldStart_date, string tcOptionType, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetScripChgsExceptionUpdate(Model.ScripChgsExceptionParam vScripChgsExceptionParam, string UserAction, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetScripChgsException(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcExchCode, string lcScripCode, System.DateTime ldStart_date, string tcOptionType, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetScripChgsExceptionUpdate(Model.ScripChgsExceptionParam vScripChgsExceptionParam, string UserAction, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SearchScripChgsException(string lcSearchstring, string lcSubString, string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3450,9 +3450,9 @@ namespace BLL
     public class bllSetelmentMaster
     {
         public bllSetelmentMaster(Model.modUser CurrentUserObj) { }
-        public clsZipFile ExProcSettleMast(Model.SettelmentParam vGetProcSettleParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcSettleMast(Model.SettelmentParam vGetProcSettleParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getClearingExchdet(string tcExchange, string tcBooktypecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getDosReportSettelmentMaster(string tcExchange, string tcBooktype, int tnFileType, int tncopies, string tcfilename, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile getDosReportSettelmentMaster(string tcExchange, string tcBooktype, int tnFileType, int tncopies, string tcfilename, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getSettelmentMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3573,7 +3573,7 @@ namespace BLL
     public class bllSpanShortfallMasterDetails
     {
         public bllSpanShortfallMasterDetails(Model.modUser CurrentUserObj) { }
-        public string Chargecodedet(string tcChargeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Chargecodedet(string tcChargeCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDetail(string tcChargeCode, double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetSpanshortper(Model.ShortFallMasterSC _List, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -3679,19 +3679,19 @@ namespace BLL
         public Model.clsZipFile getClientsForDeletion() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMatchingClientNames(string ClientCode, string FirmNumber, string lcOptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getrmscatlookup(rmscatlookup rmscat, ref string[] RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getrmschildcat() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getrmschildcat() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getSearchWindow(string strFilterCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerm(string tcterminalcode, double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey, string tcoptname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalAccCriteria(string strCondition) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDetails(int? vRecordnumber, bool AllRecords, ref int TotalCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTerminalDosFile(string ctxtFilename, string p_OutputType, int tnCopies, string telnoFen, string strExchange) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile insertfiledirect(Model.filedirectory filedirec, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string insertfiledirect(Model.filedirectory filedirec, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile insertfilefetch(double lnRecNo, string tcCalledFor, ref string[] RoleButtonArrey, string CurrCRUDState) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertTerminal(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setrmscatlookup(rmscatlookup rmscat, string tcUseraction, List<rmscatlookup> listselected) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setrmschildcat(rmschildcat rmschild, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setTerm(Model.TerminalEntity o, string tcUseraction, string tcoptname, Model.generalsplitmodify splitmodify, Model.LoginMessageMaster _LoginMessageMaster) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string setrmscatlookup(rmscatlookup rmscat, string tcUseraction, List<rmscatlookup> listselected) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string setrmschildcat(rmschildcat rmschild, string tcUseraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string setTerm(Model.TerminalEntity o, string tcUseraction, string tcoptname, Model.generalsplitmodify splitmodify, Model.LoginMessageMaster _LoginMessageMaster) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateTerminal(TerminalEntity o) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3699,7 +3699,7 @@ namespace BLL
     {
         public bllTerminalBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDosTerminalBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string GetDosTerminalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDosTerminalBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetTerminalBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetTerminalBrokerageUpdate(Model.TerminalBrokerageParam vTerminalBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetTerminalBrokerageView(out int vCount, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3715,9 +3715,9 @@ namespace BLL
     public class bllTradingmemberMaster
     {
         public bllTradingmemberMaster(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile ExProcTradingmemberMast(Model.TradingMemberParam vGetProcsTradingMemParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getTradingmemberMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getTraidingClientDetails(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string ExProcTradingmemberMast(Model.TradingMemberParam vGetProcsTradingMemParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getTradingmemberMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getTraidingClientDetails(string tcMainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTransBillDataCheck
@@ -3763,9 +3763,9 @@ namespace BLL
     public class bllTransactionDeletion
     {
         public bllTransactionDeletion(Model.modUser CurrentUserObj) { }
-        public string getClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientlisttable(string tcCashstring, string tcFostring, string CalledFrom, string lcFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTransactionData(string Cashsettlementfilter, string Fosettlementfilter, System.DateTime tdStartdate, string Clientfilter, string Scripfilter, int tnInstitutionalmarker, string Transactiontype, string Excashsettlementfilter, string ExFosettlementfilter, string tchecklockstatus, string tcTradesource) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile setDelteFileName(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string setDelteFileName(string lcFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTransactions
@@ -3808,7 +3808,7 @@ namespace BLL
         public bllTurnoverChargesRefund(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile bllTurnoverChargesRefundFill(string tcOption) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ChequeBounceChargesDetails(Model.getTurnChargesRefund param, out string tcOutputfile, out Model.clsZipFile lozip, out Model.clsZipFile JvOutFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetProductBrokerage(Model.getTurnChargesRefund TurnChargesRefund) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string GetProductBrokerage(Model.getTurnChargesRefund TurnChargesRefund) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getTurnChargesRefund(Model.getTurnChargesRefund TurnChargesRefund, ref string tcOutputfile, ref Model.clsZipFile SaveFile, ref string jvSaveFileMsg, ref string jvFileSave, ref string dpFileSave, ref string CsvFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile SaveChequeBounceChargesDetails(Model.getTurnChargesRefund param, string tcChequexmlfile, out Model.clsZipFile JvOutFile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -3875,10 +3875,10 @@ namespace BLL
     {
         public bllUserConfig(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetAllTemplates() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public byte[] GetCompanyMastertDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCompanyMastertDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public byte GetFormDefaultParam(string cOptionName, int nReportCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetReportSettings() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<Model.OffDeCrExeParm> getUserConfigDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public byte[] getUserConfigDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SendForgetPassword(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom, out string vVerificationCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public System.Collections.Generic.Dictionary<string, string> SendOTP(string cUserID, string cFirmNumber, Model.OtpMedium cOtpMedium) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetUserPassword(string cUserID, string cUserName, string cFirmNumber, string cPassword, string cVerificationCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3898,7 +3898,7 @@ namespace BLL
     {
         public bllVoucharSeriesMaster(Model.modUser CurrentUserObj) { }
         public string ExProcVovSeriesMast(Model.GetVoucharSeriesParam vGetProcVovSeriesMastExeParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getClientlisttable(string lcBankcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getVovSeriesMaster(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3985,7 +3985,7 @@ namespace BLL
         public Model.clsZipFile getcanaraexport(string tcfilename) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCanclibank(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getdealerrank(Model.dealerranking vparam, out string lcFilename, out Model.clsZipFile tcdealerfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string getMFscripexchange(Model.modmutualfundSM vmutualfsm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getMFscripexchange(Model.modmutualfundSM vmutualfsm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllstocklimitviolation

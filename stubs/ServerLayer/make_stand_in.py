@@ -147,6 +147,26 @@ def declared_type(name, folder, path, before):
     return None
 
 
+def class_spans(path):
+    """(start, end) of every class body in a file (blanked text)."""
+    b = files[path][2]
+    return [(m.end() - 1, close_of(b, m.end() - 1, '{', '}')) for m in re.finditer(r'\bclass\s+\w+[^{;]*\{', b)]
+
+
+def lhs_type(lhs, folder, path, pos):
+    """Type of the variable a value is assigned to. A member of a holder object (`completion.mResult`, written
+    in closure classes whose holder class follows the call) is looked up first in the closure class around the
+    call: the class nested directly in the client."""
+    name = lhs.split('.')[-1].lstrip('@')
+    if '.' in lhs:
+        spans = sorted([s for s in class_spans(path) if s[0] < pos < s[1]])
+        if len(spans) >= 2:
+            s, e = spans[1]
+            ds = [t for p, t in decls(path).get(name, []) if s < p < e]
+            if ds: return ds[-1]
+    return declared_type(name, folder, path, pos)
+
+
 def arg_type(e, folder, path, pos):
     e0 = ' '.join(re.sub(r'^(ref|out)\s+', '', e.strip()).split())
     for rx, t in LITERAL:
@@ -246,7 +266,7 @@ def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, 
     else:
         allops = contracts[folder].get(method) or [o for f in contracts for o in contracts[f].get(method, [])]
         mm = re.search(r'([\w.]+)\s*=\s*\(?\s*$', b[max(0, lhs_pos - 200):lhs_pos])
-        t = mm and declared_type(mm.group(1).split('.')[-1], folder, path, call_start)
+        t = mm and lhs_type(mm.group(1), folder, path, call_start)
         if t: ret = t
         elif allops: ret = allops[0].ret
         if ecall is not None and allops:
@@ -269,7 +289,7 @@ def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, 
             types[i] = 'object'
     # the value is assigned to a variable: its declared type is what the caller needs
     mm = re.search(r'([\w.]+)\s*=\s*\(?\s*$', b[max(0, lhs_pos - 200):lhs_pos])
-    t = mm and declared_type(mm.group(1).split('.')[-1], folder, path, call_start)
+    t = mm and lhs_type(mm.group(1), folder, path, call_start)
     if t and canon(t) not in ('object', 'Object'): ret = t
     if re.search(r'\breturn\s*\(?\s*$', b[max(0, lhs_pos - 100):lhs_pos]):
         # returned as it is: the enclosing method's return type
@@ -279,7 +299,7 @@ def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, 
         ret = 'object'
         mm = re.search(r'([\w.]+)\s*=\s*\(?\s*$', b[max(0, lhs_pos - 200):lhs_pos])
         if mm:
-            t = declared_type(mm.group(1).split('.')[-1], folder, path, call_start)
+            t = lhs_type(mm.group(1), folder, path, call_start)
             if t: ret = t
         elif re.search(r'new\s+(?:System\.Collections\.Generic\.)?List<([\w.]+)>\s*\(\s*$', b[max(0, lhs_pos - 200):lhs_pos]):
             ret = 'List<' + re.search(r'List<([\w.]+)>\s*\(\s*$', b[max(0, lhs_pos - 200):lhs_pos]).group(1) + '>'

@@ -65,11 +65,11 @@ namespace FenraTo.AddonProxy {
                 {
                     // The handler delegate is read when the callback runs on the UI thread. If
                     // nobody has subscribed by then, the result is dropped without notice.
-                    if (this.Owner.alhr.abbt != null)
+                    if (this.Owner.alhr.LASClientAutoMarkupCompleted != null)
                     {
                         // The cancelled flag is always false, because this path has no way to
                         // cancel.
-                        this.Owner.alhr.abbt((object) this.Owner.alhr, new LASClientAutoMarkupCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
+                        this.Owner.alhr.LASClientAutoMarkupCompleted((object) this.Owner.alhr, new LASClientAutoMarkupCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.Owner.userState));
                     }
                 }
             }

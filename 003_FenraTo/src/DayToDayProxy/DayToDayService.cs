@@ -21,6 +21,10 @@ namespace FenraTo.DayToDayProxy {
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:DayToDayService/RefreshStrikePriceStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
         Model.clsZipFile RefreshStrikePrice(out System.Collections.Generic.List<string> RoleButton, int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, bool tlOptionsatprevclose);
         
+        [System.ServiceModel.OperationContractAttribute(Action="urn:DayToDayService/getClientAngle", ReplyAction="urn:DayToDayService/getClientAngleResponse")]
+        [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:DayToDayService/getClientAngleStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
+        Model.clsZipFile getClientAngle(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, bool tlOptionsatprevclose);
+        
         [System.ServiceModel.OperationContractAttribute(Action="urn:DayToDayService/SaveStrikePrice", ReplyAction="urn:DayToDayService/SaveStrikePriceResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:DayToDayService/SaveStrikePriceStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
         string SaveStrikePrice(System.DateTime tdTransactiondate, string tXmlFilename, double tnBonusmultiplier, double tnReductionvalue, string tcExchangeOperation, double tnHavalarate);

@@ -19,14 +19,7 @@ namespace FenraTo.DayToDayProxy
 
         public event System.EventHandler<UpdatePoatoMarginPledgeCompletedEventArgs> UpdatePoatoMarginPledgeCompleted;
 
-        /// <summary>
-        /// Nothing in this class raises this event. It only collects and removes subscribers.
-        /// </summary>
-        public event System.EventHandler<saveSEBIMtfOTPCompletedEventArgs> saveSEBIMtfOTPCompleted
-        {
-            add { abpv += value; }
-            remove { abpv -= value; }
-        }
+        public event System.EventHandler<saveSEBIMtfOTPCompletedEventArgs> saveSEBIMtfOTPCompleted;
 
         public event System.EventHandler<getPledgeExecutiondtCompletedEventArgs> getPledgeExecutiondtCompleted;
 

@@ -375,7 +375,8 @@ namespace FenraTo.DayToDayProxy {
                 }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
                     if (this.GetExchangeListCompleted != null) {
-                        this.GetExchangeListCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs(_Exception, false, userState));
+                        this.GetExchangeListCompleted(this, new FenraTo.MasterProxy.GetExchangeListCompletedEventArgs(new object[] {
+                                mResult}, _Exception, false, userState));
                     }
                 }));
             });

@@ -144,7 +144,7 @@ namespace FenraTo.DayToDayProxy
         
         /// <summary>
         /// The method name differs from the event it raises. Completion is reported through
-        /// getCustmrkupsumCompleted.
+        /// GetCustmrkupsumCompleted.
         /// </summary>
         public void getCustmrkupAsync(string tcClientfilter, System.DateTime tdTransactiondate, string tcCashclientfilter, string tcTrantype, object userState) {
             System.Threading.Tasks.Task.Factory.StartNew(() => {
@@ -161,8 +161,8 @@ namespace FenraTo.DayToDayProxy
                 }
                 catch (System.Exception e) { _Exception = e; }
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(()=> {
-                    if ((this.getCustmrkupsumCompleted != null)) {
-                        this.getCustmrkupsumCompleted(this, new GetCustmrkupsumCompletedEventArgs(new object[] {
+                    if ((this.GetCustmrkupsumCompleted != null)) {
+                        this.GetCustmrkupsumCompleted(this, new GetCustmrkupsumCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, userState));
                     }
                 }));

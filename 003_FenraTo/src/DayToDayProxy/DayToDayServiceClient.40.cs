@@ -705,6 +705,10 @@ namespace FenraTo.DayToDayProxy {
             });
         }
 
+        public Model.clsZipFile getClientAngle(int tnAngleselection, string tcClientfilter, string tcScripfilter, string tcCashhavingfilter, string tcFohavingfilter, string tcCashTransactiontype, string tcFoTransactiontype, string tcCashsettlementfilter, string tcFosettlementfilter, string tcNotionalfilter, bool tlIncludebf, bool tlOptionsatprevclose) {
+            return base.Channel.getClientAngle(tnAngleselection, tcClientfilter, tcScripfilter, tcCashhavingfilter, tcFohavingfilter, tcCashTransactiontype, tcFoTransactiontype, tcCashsettlementfilter, tcFosettlementfilter, tcNotionalfilter, tlIncludebf, tlOptionsatprevclose);
+        }
+
         /// <summary>
         /// All twelve filter arguments are passed positionally, in identical order, to the BLL and
         /// to the proxy. Reordering the parameters must be done on both calls together, or values

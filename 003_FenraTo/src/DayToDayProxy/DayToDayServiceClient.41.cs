@@ -890,6 +890,12 @@ namespace FenraTo.DayToDayProxy {
                 public byj anfx;
                 public System.Exception _Exception;
                 public Model.clsZipFile mResult;
+
+                public void anfy() {
+                    if (anfx.anfv.getClientListCompleted != null) {
+                        anfx.anfv.getClientListCompleted.Invoke(anfx.anfv, new getClientListCompletedEventArgs(new object[] { mResult }, _Exception, false, anfx.userState));
+                    }
+                }
             }
         }
     }

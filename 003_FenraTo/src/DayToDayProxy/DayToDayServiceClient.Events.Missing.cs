@@ -2,6 +2,10 @@
 // subscribe to them); declared as the generated client declares its other events.
 namespace FenraTo.DayToDayProxy {
     public partial class DayToDayServiceClient {
+        public event System.EventHandler<getClientAngleCompletedEventArgs> getClientAngleCompleted;
+        
+        public event System.EventHandler<getClientListCompletedEventArgs> getClientListCompleted;
+        
         public event System.EventHandler<getSEBQtrlySummaryCompletedEventArgs> getSEBQtrlySummaryCompleted;
         
         public event System.EventHandler<getTurnoverChargesDetailsCompletedEventArgs> getTurnoverChargesDetailsCompleted;

@@ -823,6 +823,21 @@ namespace FenraTo.DayToDayProxy {
         }
     }
     
+    public class getClientAngleCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        private object[] results;
+        
+        public getClientAngleCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
+                base(error, cancelled, userState) {
+            this.results = results;
+        }
+        
+        public Model.clsZipFile Result {
+            get {
+                return ((Model.clsZipFile)(this.results[0]));
+            }
+        }
+    }
+    
     public class getClientListCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
         private object[] results;
         

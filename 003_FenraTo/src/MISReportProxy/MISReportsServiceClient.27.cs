@@ -2,7 +2,14 @@ namespace FenraTo.MISReportProxy {
     using System;
     public partial class MISReportsServiceClient : System.ServiceModel.ClientBase<MISReportsService>, MISReportsService {
         private sealed partial class fai {
+            public MISReportsServiceClient atjo;
+            public object userState;
             internal sealed partial class faj {
+                public fai atjq;
+                public Model.clsZipFile mResult;
+                public string tcBookAcfile;
+                public Model.clsZipFile vFileDetail;
+                public System.Exception _Exception;
                 public void atjr() {
                     if ((this.atjq.atjo.ExportInspBookofAccountsCompleted != null)) {
                         this.atjq.atjo.ExportInspBookofAccountsCompleted(this.atjq.atjo, new ExportInspBookofAccountsCompletedEventArgs(new object[] {

@@ -954,6 +954,19 @@ namespace FenraTo.MasterProxy {
                 // Queues apsm on the UI thread, the same way the other calls queue RaiseCompleted.
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.apsm), new object[0]);
             }
+        
+            // The completion holder Run fills; apsm raises ExProcProsClientMastCompleted on the UI thread.
+            internal sealed class deu {
+                public det apsl;
+                public System.Exception _Exception;
+                public string mResult;
+
+                public void apsm() {
+                    if (this.apsl.Client.ExProcProsClientMastCompleted != null) {
+                        this.apsl.Client.ExProcProsClientMastCompleted(this.apsl.Client, new ExProcProsClientMastCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.apsl.userState));
+                    }
+                }
+            }
         }
     }
 }

@@ -5,8 +5,13 @@ namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
         
         private sealed partial class dhh {
+            public MasterServiceClient apxl;
+            public object userState;
             
             internal sealed partial class dhi {
+                public dhh apxn;
+                public Model.clsZipFile mResult;
+                public System.Exception _Exception;
                 
                 /// <summary>
                 /// Raises the details-completed event with the result and the owner's RoleButton.
@@ -1137,6 +1142,20 @@ namespace FenraTo.MasterProxy {
                 // Queued, not awaited. The completion object carries this run's result, count and
                 // error.
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.aqaq));
+            }
+        
+            // The completion holder aqao fills; aqaq raises GetPostingAccountCompleted on the UI thread.
+            internal sealed class diw {
+                public div aqap;
+                public System.Exception _Exception;
+                public Model.clsZipFile mResult;
+                public int vCount;
+
+                public void aqaq() {
+                    if (this.aqap.aqan.GetPostingAccountCompleted != null) {
+                        this.aqap.aqan.GetPostingAccountCompleted(this.aqap.aqan, new GetPostingAccountCompletedEventArgs(new object[] { this.mResult, this.vCount }, this._Exception, false, this.aqap.userState));
+                    }
+                }
             }
         }
     }

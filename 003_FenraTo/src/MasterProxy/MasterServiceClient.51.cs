@@ -39,7 +39,7 @@ namespace FenraTo.MasterProxy {
                     {
                         // A new client is created for every call. The service branch therefore
                         // does not depend on the state of any earlier client.
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         // Out parameters come first in the service signature, so vCount and
                         // SearchRecNo are listed before the inputs.
                         completion.mResult = client.GetCashCompanyMasterView(out completion.vCount, out completion.SearchRecNo, this.vRecordnumber, this.AllRecords, this.SearchRecord, this.lcOownCode, this.tcOptionType);
@@ -127,7 +127,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         // RoleButton is an out argument of the service call. The field is assigned
                         // only when the call returns normally. If it throws, the field keeps its
                         // previous value.
@@ -218,7 +218,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetDosCashCompanyMaster(out completion.p_OutputType, this.lcMainString, this.tcfilename, this.tncopies, this.tnFileType, this.tcFirmname, this.tcOrderBy, this.lcStartCode, this.lcEndCode, this.lcStartName, this.lcEndName);
                     }
                 }
@@ -287,7 +287,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.SearchCashCompanyMaster(this.lcSearchstring, this.lcSubString);
                     }
                 }
@@ -349,7 +349,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetCashCompanyMasterUpdate(this.vCashCompanyMasterParam, this.UserAction);
                     }
                 }
@@ -435,7 +435,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         // All three outputs (count, maximum brokerage, role buttons) come back
                         // only on success. On failure the holder keeps 0 and 0.0, and RoleButton
                         // keeps its earlier value.
@@ -513,7 +513,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetNormalBrokerageUpdate(this.vNormalBrokerageParam, this.UserAction, this.tcOptionType);
                     }
                 }
@@ -586,7 +586,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetNormalBrokerageBrowse(this.tnAngelSelection, this.tcMainstring, this.tcSubstring, this.tcOptionType, this.tcCalledFor, ref this.p_Error);
                     }
                 }
@@ -660,7 +660,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetDosNormalBrokerage(out completion.p_OutputType, this.tcMainstring, this.tcfilename, this.tncopies, this.tnFileType, this.tcStartCode, this.tcEndCode, this.tcOptionType);
                     }
                 }
@@ -771,7 +771,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetDeliveryBrokerageView(out completion.vCount, out completion.vMaxBrok, out this.aqfb.RoleButton, this.vRecordnumber, this.AllRecords, this.SearchRecord, this.lcOownCode, this.lcDevice, this.lcOptionType, this.lcCalledFor);
                     }
                 }
@@ -852,7 +852,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetDeliveryBrokerageBrowse(this.tcMainstring, this.tcSubstring, this.tcOptionType, this.tcCalledFor, ref this.p_Error);
                     }
                 }
@@ -915,7 +915,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetDeliveryBrokerageUpdate(this.vDeliveryBrokerageParam, this.UserAction, this.lcOptionType);
                     }
                 }
@@ -987,7 +987,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetDosDeliveryBrokerage(out completion.p_OutputType, this.tcMainstring, this.tcfilename, this.tncopies, this.tnFileType, this.tcStartCode, this.tcEndCode, this.tcOptionType);
                     }
                 }
@@ -1065,7 +1065,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetTerminalBrokerageView(out completion.vCount, out this.aqfr.RoleButton, this.vRecordnumber, this.AllRecords, this.SearchRecord, this.lcOownCode, this.tcOptionType);
                     }
                 }
@@ -1139,7 +1139,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetTerminalBrokerageBrowse(this.tcMainstring, this.tcSubstring, this.tcOptionType, ref this.p_Error);
                     }
                 }
@@ -1201,7 +1201,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetTerminalBrokerageUpdate(this.vTerminalBrokerageParam, this.UserAction);
                     }
                 }
@@ -1273,7 +1273,7 @@ namespace FenraTo.MasterProxy {
                     }
                     else
                     {
-                        client = FenraTo.MasterProxy.ServiceFactory.CreateMasterClient();
+                        client = FenraTo.ServiceFactory.CreateMasterClient();
                         completion.mResult = client.GetDosTerminalBrokerage(out completion.p_OutputType, this.tcMainstring, this.tcfilename, this.tncopies, this.tnFileType, this.tcStartCode, this.tcEndCode);
                     }
                 }

@@ -6,8 +6,13 @@ namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
         partial class dna
         {
+            public MasterServiceClient aqix;
+            public object userState;
             partial class dnb
             {
+                public dna aqiz;
+                public Model.clsZipFile mResult;
+                public System.Exception _Exception;
                 public void aqja()
                 {
                     if (aqiz.aqix.GetClientScripBrokerageBrowseCompleted != null)

@@ -1,22 +1,67 @@
 namespace FenraTo.MasterProxy {
 	public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
-        
-        /// <summary>
-        /// Starts a client count lookup for one client code and returns at once; the result arrives
-        /// through the completion callback given to InvokeAsync, not through a value returned here.
-        /// </summary>
-        public void getClientCountAsync(string tcClientCode) {
-            // The begin delegate is created on first use and then kept in the field, so repeated
-            // calls reuse one delegate instance.
-            if ((this.onBegingetClientCount == null)) {
-                this.onBegingetClientCount = new BeginOperationDelegate(this.OngetClientCount);
-            }
-			// The client code is passed twice: once as the single call argument and once as the
-			// user state, so the completion handler can tell which client a result belongs to.
-			this.InvokeAsync(this.onBegingetClientCount, new object[] {
-                        tcClientCode}, this.onBegingetClientCountCompleted, tcClientCode);
-		 }
+        // Each XAsync below runs its On<op>(object[] args) on a worker thread through InvokeAsync: args holds the
+        // call's values followed by the user state. On<op> raises the completed event itself on the dispatcher.
+        private delegate void BeginOperationDelegate(object[] args);
 
+        private BeginOperationDelegate onBegingetFirstHolder;
+        private System.Threading.SendOrPostCallback onBegingetFirstHolderCompleted;
+        private BeginOperationDelegate onBegingetSecondHolder;
+        private System.Threading.SendOrPostCallback onBegingetSecondHolderCompleted;
+        private BeginOperationDelegate onBegingetThirdHolder;
+        private System.Threading.SendOrPostCallback onBegingetThirdHolderCompleted;
+        private BeginOperationDelegate onBegingetAdditionalInform;
+        private System.Threading.SendOrPostCallback onBegingetAdditionalInformCompleted;
+        private BeginOperationDelegate onBegingetKRALookup;
+        private System.Threading.SendOrPostCallback onBegingetKRALookupCompleted;
+        private BeginOperationDelegate onBegingetAddnlGridLookup;
+        private System.Threading.SendOrPostCallback onBegingetAddnlGridLookupCompleted;
+        private BeginOperationDelegate onBegingetjallaLorI;
+        private System.Threading.SendOrPostCallback onBegingetjallaLorICompleted;
+        private BeginOperationDelegate onBegingetjallaLorII;
+        private System.Threading.SendOrPostCallback onBegingetjallaLorIICompleted;
+        private BeginOperationDelegate onBegingetjallaLorIII;
+        private System.Threading.SendOrPostCallback onBegingetjallaLorIIICompleted;
+        private BeginOperationDelegate onBegingetBrokerage;
+        private System.Threading.SendOrPostCallback onBegingetBrokerageCompleted;
+        private BeginOperationDelegate onBegingetUserDefineDetailII;
+        private System.Threading.SendOrPostCallback onBegingetUserDefineDetailIICompleted;
+        private BeginOperationDelegate onBegingetUserDefine;
+        private System.Threading.SendOrPostCallback onBegingetUserDefineCompleted;
+        private BeginOperationDelegate onBegingetSmsInfo;
+        private System.Threading.SendOrPostCallback onBegingetSmsInfoCompleted;
+        private BeginOperationDelegate onBegingetClientStatus;
+        private System.Threading.SendOrPostCallback onBegingetClientStatusCompleted;
+        private BeginOperationDelegate onBegingetBasicDataIV;
+        private System.Threading.SendOrPostCallback onBegingetBasicDataIVCompleted;
+        private BeginOperationDelegate onBegingetJointHolder;
+        private System.Threading.SendOrPostCallback onBegingetJointHolderCompleted;
+        private BeginOperationDelegate onBegingetUccMastDetails;
+        private System.Threading.SendOrPostCallback onBegingetUccMastDetailsCompleted;
+        private BeginOperationDelegate onBegingetGenOptI;
+        private System.Threading.SendOrPostCallback onBegingetGenOptICompleted;
+        private BeginOperationDelegate onBegingetGenOptII;
+        private System.Threading.SendOrPostCallback onBegingetGenOptIICompleted;
+        private BeginOperationDelegate onBegingetGenOptIII;
+        private System.Threading.SendOrPostCallback onBegingetGenOptIIICompleted;
+        private BeginOperationDelegate onBegingetGenOptIV;
+        private System.Threading.SendOrPostCallback onBegingetGenOptIVCompleted;
+        private BeginOperationDelegate onBegingetGenOptV;
+        private System.Threading.SendOrPostCallback onBegingetGenOptVCompleted;
+        private BeginOperationDelegate onBegingetGenOptVI;
+        private System.Threading.SendOrPostCallback onBegingetGenOptVICompleted;
+
+        private void InvokeAsync(BeginOperationDelegate operation, object[] inValues, System.Threading.SendOrPostCallback operationCompleted, object userState) {
+            object[] args = new object[inValues.Length + 1];
+            inValues.CopyTo(args, 0);
+            args[inValues.Length] = userState;
+            System.Threading.Tasks.Task.Factory.StartNew(delegate {
+                operation(args);
+                if (operationCompleted != null) operationCompleted(userState);
+            });
+        }
+
+        
         /// <summary>
         /// Starts the first holder lookup for one client code; the result is raised later through
         /// getFirstHolderCompleted on the UI thread.

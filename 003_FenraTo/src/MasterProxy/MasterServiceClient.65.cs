@@ -3,7 +3,12 @@ namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraTo.MasterProxy.MasterService>, FenraTo.MasterProxy.MasterService {
         
         private sealed partial class ehu {
+            public MasterServiceClient arym;
+            public object userState;
             internal sealed partial class ehv {
+                public ehu aryo;
+                public Model.clsZipFile mResult;
+                public System.Exception _Exception;
                 public void aryp() {
                     // The event is raised only when a handler is attached. Otherwise the result is
                     // discarded.
