@@ -52,7 +52,7 @@ namespace BLL
         public BLLBranchGrpMaster(Model.modUser CurrentUserObj) { }
         public string DelBranchGrp(string tcCtclBrCode, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBranchGrpMaster(string OptionName, ref string[] RoleButtonArrey, ref string lcResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getBranchGrpMaster(out System.Collections.Generic.List<string> RoleButton, out string lcResult, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getBranchGrpMaster(out string[] RoleButton, out string lcResult, string OptionName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertBrGroup(string tcCtclBrCode, string tcAdminGrpCode, string OptionName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -255,7 +255,7 @@ namespace BLL
     public class BLLExportImportExcel
     {
         public BLLExportImportExcel(Model.modUser CurrentUserObj) { }
-        public object ExportBankAccBal(System.DateTime tdTransactiondate, string tcXmlFile, string tccircularid, string tcDocpath, string tcoptiontype, string cscripcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile ExportBankAccBal(System.DateTime tdTransactiondate, string tcXmlFile, string tccircularid, string tcDocpath, string tcoptiontype, string cscripcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class BLLFinBalances
@@ -398,7 +398,7 @@ namespace BLL
     {
         public BLLPaymentDetails(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile Chequedetails(string tcStartchequeno, string tcEndchequeno, string tcExportcriteria, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnStartPhysicalno, string tcCashbankcode, string tcRtgsExportFormat, string tcAcceptedmode, Model.PaymentDetailsSC _PaymentDetailsSC, int tnchqprintforreversal, ref string p_error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile Chequeexport(string lstDetailsFile, ref System.Collections.Generic.List<string> FilePath, ref string vBatchResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile Chequeexport(string lstDetailsFile, ref List<string> FilePath, ref string vBatchResult) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile createChequeZip(System.Collections.Generic.List<string> lstFiles) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCBCode(long tnBatchnumber) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getChequeDetails(string tcAcCode, string tcCheque, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -862,10 +862,10 @@ namespace BLL
     {
         public bllBankMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getBankmaster(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetBankMasterLoad(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetBankMasterLoad(out int count, out System.Collections.Generic.List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBankSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetNotesPrefix(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public clsZipFile GetNotesPrefix(int count, List<string> RoleButton, int? RecordNum, out bool AllRecords, out string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetNotesPrefix(out int count, out System.Collections.Generic.List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public clsZipFile GetNotesPrefix(Nullable<int> count, bool RoleButton, string RecordNum, out int AllRecords, out string[] tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetBankMaster(string Oowncode, string Fibsacct, string Address1, string Address2, string Address3, string City, int Pincode, int AccountNoLength, string RTGSBankName, string PaymentMode, string UserAction, string CODINBANKCODE, string CLIENCODE, int NMAPPING, int NDUALMAPPING, int NATOMBANK, string CATOMBANKCODE) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1167,7 +1167,7 @@ namespace BLL
         public bllCTCLterminal(Model.modUser CurrentUserObj) { }
         public string ExProcCTCLterminal(Model.CTCLterminalParam vGetProcCTCLtermParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getCTCLterminal(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getCTCLTerminalLoad(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getCTCLTerminalLoad(out int count, out System.Collections.Generic.List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetCTCLTerminalOpr(GetCtclTerminalMaster vCTCLParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosCTCLTerminal(string tcfilename, int tncopies, int tnFileType, string tcFirmname, out string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getWholeCTCLTerminal(string tcOptionName, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1186,7 +1186,7 @@ namespace BLL
         public bllCarryForwardBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetCarryForwardBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetCarryForwardBrokerageUpdate(Model.CarryForwardBrokerageParam vCarryForwardBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCarryForwardBrokerageView(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCarryForwardBrokerageView(out int vCount, out System.Collections.Generic.List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosCarryForwardBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1245,6 +1245,7 @@ namespace BLL
     {
         public bllCashCompanyMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetCashCompanyMasterDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCashCompanyMasterDetails(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetCashCompanyMasterUpdate(Model.CashCompanyMasterParam vCashCompanyMasterParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCashCompanyMasterView(out int vCount, out int SearchRecNo, System.Nullable<int> vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCashCompanyMasterView(System.Nullable<int> vRecordnumber, bool AllRecords, ref int vCount, bool SearchRecord, string lcOownCode, string tcOptionType, ref int SearchRecNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1546,7 +1547,7 @@ namespace BLL
         public bllClientScripBrokerage(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetClientScripBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetClientScripBrokerageUpdate(Model.ClientScripBrokerageParam vClientScripBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetClientScripBrokerageView(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcScripCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetClientScripBrokerageView(out int vCount, out System.Collections.Generic.List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcScripCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getClientScripCompany(string lcSearchstring, string lcSubString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetClientScripnName(string tcSearchType, string tcSearchCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosClientScripBrokerage(string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -1695,7 +1696,7 @@ namespace BLL
     {
         public bllContracts(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile Contdigitalclifilter(System.DateTime tdTransactiondate, int tnAngleselection, int tnDatasessionid, string tcClientfilter, string tcClientnamefilter, string tcDigitalprovider, int tnPrintonlybounced, int tnPrintonlyFailures, string tcCashsettlementfilter, string tcFosettlementfilter, int tnIgnoreeconfirm, int tnIgnoreFamily, int tnMergecontract, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, string tcContractselfilter, int tnIgnoresubbroker, string tcFileLocation, int tnIgnoreinstitution, int tnSegment) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile derivativescontract(string tcExchangecode, string tcBooktypecode, string tcGroupName, int tnSettlement, string tcClientfilter, System.DateTime tdTransactiondate, int tnPrintbouncedcontract, int tnOnlyfailures, int tnAnglselection, bool tlContbillcombine, string tcExchangeOperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcCliinstfilter, string tcStartClientCode, string tcEndClientCode, string ReportType, System.Collections.Generic.List<Model.getSettlementMaster> _SelectedSettle, int tnIgnoreinstitution, out object ds, out string vXmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile derivativescontract(string tcExchangecode, string tcBooktypecode, string tcGroupName, int tnSettlement, string tcClientfilter, System.DateTime tdTransactiondate, int tnPrintbouncedcontract, int tnOnlyfailures, int tnAnglselection, bool tlContbillcombine, string tcExchangeOperation, string tcScripfilter, int tnSortorder, int tnEntirecontract, double tnStartcontractno, double tnEndcontractno, int tnIgnoresubbroker, int tnIgnoreeconfirm, int tnIgnoreFamily, string tcCliinstfilter, string tcStartClientCode, string tcEndClientCode, string ReportType, System.Collections.Generic.List<Model.getSettlementMaster> _SelectedSettle, int tnIgnoreinstitution, out DataSet ds, out string vXmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DigtalContractSave(System.Collections.Generic.List<Model.DigitalContract> _DigCont) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCALTATRAContractSpecification(string tcExchangecode, string tcBooktypecode, int tnSettlement, string tcScripmasterfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1704,7 +1705,7 @@ namespace BLL
     {
         public bllCorporateCtctlDealer(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetBranchDealerCode() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetCorporateCTCLDealer(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetCorporateCTCLDealer(out int count, out System.Collections.Generic.List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCorporateCTCLDealer(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetCorporateCTCLDealer(string CTCLGroupCode, string CTCLDealerCode, string CTCLCurrDealerCode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1818,7 +1819,7 @@ namespace BLL
         public bllDebarredEntity(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetDebarredAccCriteria(string searchCriteria) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDebarredDetails(System.Nullable<int> vRecordnumber, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetDebarredEntity(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDebarredEntity(out int vCount, out System.Collections.Generic.List<string> RoleButton, int? vRecordnumber, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateDebarredEntity(DebarredEntityParam vDebarredEntity, string useraction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -1841,7 +1842,7 @@ namespace BLL
         public string GetFOContractMultiplier(string tcfilename, string tcExchangecode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSebiMtfdata(string tcExchange, string tcfilename, string tcOperation, out string cMessage) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertSebiPayout(Model.DelSebiPayout listSeb) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public System.Collections.Generic.List<string> RoleCheck(ref string tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public System.Collections.Generic.List<string> RoleCheck(ref string[] tcInstrole, string tcContractrole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile UpdateCheckSQL(int CheckAccountGroup, int CheckAccount) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpdateFirmName(string tcoldfirmname, string tcnewfirmname) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -1990,7 +1991,7 @@ namespace BLL
     public class bllDistinctValuation
     {
         public bllDistinctValuation(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetDistinctValuation(out List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetDistinctValuation(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDistinctValuation(out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string UpDelDistinctValuation(string UpdatingString, string ROWID) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2122,12 +2123,13 @@ namespace BLL
     public class bllFTBrokerageExport
     {
         public bllFTBrokerageExport(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile GetFTBrokerageExport(DateTime tdStartdate, DateTime tdEnddate, ref string lcBrokerageOutputFilename, int tnProducttype, ref clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetFTBrokerageExport(DateTime tdStartdate, DateTime tdEnddate, ref string lcBrokerageOutputFilename, int tnProducttype, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllFTDealerMasterExport
     {
         public bllFTDealerMasterExport(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile Export(int tnEntireclients, string tcClientcode, int tnIgnoreInternetclients, int tnTimeselection, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcFilepath, string tcFilename, System.DateTime tdTodaydate, int tnExportactiveclients, int tnMapclientacrossdealers, string tcExportdatafor, string tcFirmfilter, int tnCntDealermapping, int tnIgnoreprovider, int tnDealerHomapping, string OptionTyp, int tnOnlyFileexport, string tcVersionnumber, int tnOnlymodified, int tncodefilter, out string tcExportPaths) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile ExportClientAsianFiles(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getBTSTDetails(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDealerclmapping(Model.ClientDealerMappingParamSC mMappingParamSC) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2144,7 +2146,7 @@ namespace BLL
     {
         public bllFTPrefrenceRiskTempMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile CheckConcateString(string ConcateString) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetFTPrefrenceRiskTempMaster(out List<string> RoleButton, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetFTPrefrenceRiskTempMaster(out System.Collections.Generic.List<string> RoleButton, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFTPrefrenceRiskTempMaster(string tcOptionType, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetFTPrefrenceRiskTempMaster(ModFTPrefRiskTemplate vFTParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2546,7 +2548,7 @@ namespace BLL
     {
         public bllInvestorGroupMaster(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getInvestorDosFile(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetInvestorGroup(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetInvestorGroup(out int count, out System.Collections.Generic.List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetInvestorGroup(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetInvestorGroup(string InvestorGroupID, string InvestorGroupName, string Address, string City, int Pincode, string State, string Country, string Telephone, string Fax, string EmailID, string PanGir, string Mobile, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -2576,9 +2578,9 @@ namespace BLL
     public class bllLDClassLibrary
     {
         public bllLDClassLibrary(Model.modUser CurrentUserObj) { }
-        public string CommonRolesDetails(System.Collections.Generic.List<string> RoleButton, string AddRole, string EditRole, ref string DeleteRole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public string CommonRolesDetails(string AddRole, string EditRole, string DeleteRole, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string CommonRolesDetails(string RoleButton, string AddRole, string EditRole, ref string[] DeleteRole) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string DeleteLayout(Model.LetterLayout layout) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public string DeleteLayout(string layout) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile DownloadFileBll(string FileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void DuplClientChqNo(string CashBank, string ChequeNo, string VoucherNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public void DuplicateChequeNo(string CashBank, string ChequeNo, string VoucherNo) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -2904,7 +2906,7 @@ namespace BLL
     public class bllOnlineOfflineBrokerageSave
     {
         public bllOnlineOfflineBrokerageSave(Model.modUser CurrentUserObj) { }
-        public Model.clsZipFile getSelectionDetails(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getSelectionDetails(out string[] RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllOnlineReports
@@ -2951,7 +2953,7 @@ namespace BLL
         public Model.clsZipFile GetDosOptionWriterBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetOptionWriterBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetOptionWriterBrokerageUpdate(Model.OptionWriterBrokerageParam vOptionWriterBrokerageParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetOptionWriterBrokerageView(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetOptionWriterBrokerageView(out int vCount, out System.Collections.Generic.List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllOrderAssistCharges
@@ -2985,7 +2987,7 @@ namespace BLL
         public Model.clsZipFile GetPOAIdMaster(Nullable<int> RecordNum, bool AllRecords, string tcOptionType, out int vCount, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetSubProductDetails(Model.SubProductMasterSC vSubProductParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSubProductMaster(System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType, ref int vCount, ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getSubProductMaster(out int count, out System.Collections.Generic.List<string> RoleButton, System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getSubProductMaster(out int count, out string[] RoleButton, System.Nullable<int> RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllPOAPayin
@@ -3025,9 +3027,9 @@ namespace BLL
     {
         public bllPaymentDetermination(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile getBranchCodes() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetExceptionalDealerBranch(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetExceptionalDealerBranch(out int count, out System.Collections.Generic.List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetExceptionalDealerBranch(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetPaymentDetermination(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetPaymentDetermination(out int count, out System.Collections.Generic.List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetPaymentDetermination(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getPaymentDosFile(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getPaymentDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3124,7 +3126,7 @@ namespace BLL
         public Model.clsZipFile AutoPositionSquareoff(System.DateTime tdTrandate, System.DateTime tdMarketdate, double tnMinbrokerage, double tnBrokpercent, double tnBelowmktpercent, string tcSqoffmethod, int tnMinSquareoffdebit, int tnPreviousyear, int tnIgnoresebimtf, int tnSebimtfproductcode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string AutoPositionSquareOffSave(System.DateTime tdDfTranDate, double tnMinBrok, double tnBrokPercentage, double tnSquareOFFValue, double tnBelowMktPercentage, string tcSquareOFFMethod, int tnIgnoreAmount, string lcXmlFileName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile Autoposreconcile(System.DateTime tdTrandate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public List<Model.ModResult> getproduct() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getproduct() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string InsertTransitFunds(string fileName, System.DateTime fundDate) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile PositionSquareOff(System.DateTime tdCurrentDate, System.DateTime tdMarketdate, System.DateTime tdIlliquiddate, System.DateTime tdPoadate, int tnpreviousyear, int tnIgnoresebimtf, int tnSebimtfproductcode, int tnOnlySebimtf) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -3216,7 +3218,7 @@ namespace BLL
         public clsZipFile getBankSearch(string lcSearchFilter) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getRTGSBankDosFile(string tcOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile getRTGSBankDosFile(string tcOutputFileName, string tcAction, int tnNoOfCopies, string tcCompnayName) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetRTGSBankMaster(out int count, out List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetRTGSBankMaster(out int count, out System.Collections.Generic.List<string> RoleButton, int? RecordNum, bool AllRecords, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public clsZipFile GetRTGSBankMaster(int? RecordNum, bool AllRecords, string tcOptionType, out int count, out string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SetRTGSBankMaster(string RTGSBankName, string IFSCCode, string Branch, string City, string State, string RTGSBankAddress, string MICRcode, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
@@ -3524,7 +3526,7 @@ namespace BLL
         public bllSlipBookMaster(Model.modUser CurrentUserObj) { }
         public string ExProcSlipBookMast(Model.slipbookdetailsParam vGetProcSlipBookExeParm, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetDosSlipMaster(string ccboDepository, string ccboDepositoryBooktype, string tcfilename, int tncopies, int tnFileType, int nchkentDepo, int nchkentSliptype, string tcFirmname, ref string p_OutputType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile getNBFCPoaClientSlipBookMaster(out List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getNBFCPoaClientSlipBookMaster(out System.Collections.Generic.List<string> RoleButton) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getslipbook(ref string[] RoleButtonArrey) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
@@ -3793,7 +3795,7 @@ namespace BLL
         public Model.clsZipFile GetDosTurnOverBrokerage(out string p_OutputType, string tcMainstring, string tcfilename, int tncopies, int tnFileType, string tcStartCode, string tcEndCode, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetTurnOverBrokerageBrowse(string tcMainstring, string tcSubstring, string tcOptionType, string tcOptionSelected, ref string p_Error) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string GetTurnOverBrokerageUpdate(Model.TurnOverBrokerageMasterParam vTurnOverBrokerageMasterParam, string UserAction, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetTurnoverBrokerageView(out int vCount, out List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetTurnoverBrokerageView(out int vCount, out System.Collections.Generic.List<string> RoleButton, int? vRecordnumber, bool AllRecords, bool SearchRecord, string lcOownCode, string lcDevice, string tcOptionType) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllTurnoverBudget
@@ -3830,7 +3832,7 @@ namespace BLL
         public System.Collections.Generic.List<Model.clsZipFile> CreateUCCFile(string tcXmlfile, int tnSelectiveclient, int tnOnlyUnexported, int tnOnlyPAN, int tnEntireBranch, string tcBranchcode, string tcStartClient, string tcEndClient, int tnBatchnumber, int tnIgnoreInactivecl, int tnCompulsorybank, int tnBulkModification, int tnClearExportedcl, int tncashorderivative, int tnonlyModified, int tnBankBranch, System.DateTime tdStartdate, System.DateTime tdEnddate, int tnBulkEmailmobilemodification, int tnUIDUpdation, int tnCommodityItemsTradingstatus, bool tbAPIlink, System.Collections.Generic.List<Model.tblld> _mlist, int tnBulkIncome, int tnAccountclosure, int tnBseCustodian) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string ExecuteUccResponce(string tcFirmnumber, string tcExchOperation, string tcResponcefile, bool tlKraucc) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetBranch() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public Model.clsZipFile GetExchange(ref string Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile GetExchange(ref string[] Option) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetFirm() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetSearchClient(string tcfirmfilter, string tcFiletrcond, string tcBranchFilter, string tcSubmainstring) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetUCCClientlist(string tcExchcode, int tnCompulsoryBank, int tnOnlyUnexportedClients, int tnIgnoreInActiveclient, int tnExportOnlyPan, int tnEntireclient, string tcStartClient, string tcEndclient, int tnentirebranch, string tcStartBranch, string tcOpeningDatecriteria, bool tlEntiredate, bool tlModifiedDate, System.DateTime tdStartdate, System.DateTime tdEnddate, string tcfirmnumber, string tcExchOperation, bool tlCashsegment, bool tlKraucc, int tnBulkemailmobile, int tnCommodityItemsTradingstatus, int tnBulkIncome, int tnAccountclosure) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3876,7 +3878,7 @@ namespace BLL
         public bllUserConfig(Model.modUser CurrentUserObj) { }
         public Model.clsZipFile GetAllTemplates() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetCompanyMastertDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
-        public byte GetFormDefaultParam(string cOptionName, int nReportCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public byte[] GetFormDefaultParam(string cOptionName, int nReportCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile GetReportSettings() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public byte[] getUserConfigDetails() { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public string SendForgetPassword(string cUserID, string cUserName, string cFirmNumber, string cEmailID, string cMobileNo, string cSendingFrom, out string vVerificationCode) { throw new System.NotSupportedException(BLL.StandIn.Message); }
@@ -3960,6 +3962,12 @@ namespace BLL
         public string GetZoneDetails(Model.ZonalParam vZonalParam, string UserAction) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
+    public class blldpc9fileconversion
+    {
+        public blldpc9fileconversion(Model.modUser CurrentUserObj) { }
+        public Model.clsZipFile getDpc9file(System.Collections.Generic.List<Model.Dpc9fileconvert> mlistdpc9, ref string tcdpc9file, ref Model.clsZipFile vFileDetail) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+
     public class bllexbill
     {
         public bllexbill(Model.modUser CurrentUserObj) { }
@@ -3986,6 +3994,7 @@ namespace BLL
         public Model.clsZipFile getCanclibank(string tcOpt, int tnEntireClient, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, string FileExt) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getdealerrank(Model.dealerranking vparam, out string lcFilename, out Model.clsZipFile tcdealerfile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
         public Model.clsZipFile getMFscripexchange(Model.modmutualfundSM vmutualfsm) { throw new System.NotSupportedException(BLL.StandIn.Message); }
+        public Model.clsZipFile getregofsec(System.DateTime tdStartDate, System.DateTime tdEndDate, string tcStartclientcode, string tcEndclientcode, string tcClientfilter, int tnAngleselection, string tcFirmfilter, string tcoptname, int tnEntireProduct, string tcProductfilter, ref string lcuccrecofile) { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 
     public class bllstocklimitviolation

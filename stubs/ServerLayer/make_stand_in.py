@@ -133,6 +133,12 @@ def decls(path):
             t = m.group(1)
             if t in KEYWORDS or t == 'var' or t.split('.')[-1] in KEYWORDS: continue
             d[m.group(2)].append((m.start(), t))
+        b = files[path][2]
+        for m in re.finditer(r'\bvar\s+@?(\w+)\s*=\s*new\s+([\w.]+(?:' + GEN + r')?)\s*\(', b):
+            e = close_of(b, m.end() - 1)
+            if e > 0 and b[e + 1:].lstrip().startswith(';'):
+                d[m.group(1)].append((m.start(), m.group(2)))   # `var x = new T(...);`
+        for v in d.values(): v.sort()
         _decls[path] = d
     return _decls[path]
 
@@ -210,7 +216,7 @@ def server_class(q):
     if '.' in q:
         ns, name = q.rsplit('.', 1)
         if ns in SERVER_NS: return SERVER_NS[ns], name
-    elif re.match(r'(bll|BLL|Bll|bal)[A-Z]\w*$', q) and q not in CLIENT_CLASSES:
+    elif re.match(r'((bll|BLL|Bll)\w+|bal[A-Z]\w*)$', q) and q not in CLIENT_CLASSES:
         return 'BLL', q   # named bare under the files' `using BLL;`
     return None
 
@@ -263,6 +269,10 @@ def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, 
                 if norm(a) in en: types[i], names[i] = op.params[en.index(norm(a))][1:]
         else:
             types = [p.type for p in op.params]; names = [p.name for p in op.params]
+            if ecall is None:   # the other branch calls another operation: what the call passes decides
+                for i, a in enumerate(bargs):
+                    t = arg_type(a, folder, path, call_start)
+                    if t and t not in ('object', 'var'): types[i] = t
     else:
         allops = contracts[folder].get(method) or [o for f in contracts for o in contracts[f].get(method, [])]
         mm = re.search(r'([\w.]+)\s*=\s*\(?\s*$', b[max(0, lhs_pos - 200):lhs_pos])
@@ -277,6 +287,12 @@ def record(cls, folder, path, b, raw, call_start, method, args_start, args_end, 
                         if norm(a) in en: types[i], names[i] = o.params[en.index(norm(a))][1:]
                     break
     score = sum(t is not None for t in types)
+    # a variable passed by ref/out must have the parameter's exact type: its declared type beats the contract's
+    for i, a in enumerate(bargs):
+        mm = re.fullmatch(r'(ref|out)\s+(?:this\.)?([\w.]+)', ' '.join(a.split()))
+        if mm:
+            t = lhs_type(mm.group(2), folder, path, call_start)
+            if t and t != 'var': types[i] = t
     for i, a in enumerate(bargs):
         if names[i] is None:
             mm = re.fullmatch(r'(?:(?:ref|out)\s+)?(?:[\w.<>\[\]]+\s+)?[\w.]*?@?(\w+)', ' '.join(a.split()))
@@ -367,14 +383,14 @@ for ns, items in sorted(by_ns.items()):
             groups.setdefault((c.method, tuple(m for m, t, n in c.args)), []).append(c)
         used = set()
         for (method, mods), cs in groups.items():
-            shape = (method, tuple(bool(m) for m in mods))
-            if shape in used: continue   # ref and out cannot tell two overloads apart
-            used.add(shape)
             cs = sorted(cs, key=lambda c: -c.score)
             sigs = []
             for c in cs:   # call sites passing other types get their own overload
                 pt = tuple(canon(t) for m, t, n in c.args)
                 if any(pt == s[1] for s in sigs): continue
+                shape = (method, tuple(bool(m) for m in mods), pt)
+                if shape in used: continue   # ref and out cannot tell two overloads apart
+                used.add(shape)
                 if c.score < cs[0].score and any(canon(t) == 'object' for m, t, n in c.args): continue
                 sigs.append((c, pt))
             for c, pt in sigs:

@@ -319,6 +319,10 @@ namespace FenraTo.AddonProxy {
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:AddonService/LASClientAutoMarkupStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
         string LASClientAutoMarkup(string FirmNumber, string FinancialYear, string SecondFimrnumber);
         
+        [System.ServiceModel.OperationContractAttribute(Action="urn:AddonService/GetFirmChangeAmountHistory", ReplyAction="urn:AddonService/GetFirmChangeAmountHistoryResponse")]
+        [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:AddonService/GetFirmChangeAmountHistoryStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
+        Model.clsZipFile GetFirmChangeAmountHistory(string FirmNumber, string FinancialYear, string SecondFimrnumber);
+        
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:AddonService/ShortageTradeFileScStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
         [System.ServiceModel.OperationContractAttribute(Action="urn:AddonService/ShortageTradeFileSc", ReplyAction="urn:AddonService/ShortageTradeFileScResponse")]
         Model.clsZipFile ShortageTradeFileSc(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstShortageTrade);

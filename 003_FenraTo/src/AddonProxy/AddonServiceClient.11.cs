@@ -568,6 +568,13 @@ namespace FenraTo.AddonProxy {
             });
         }
 
+        private void OnGetFirmChangeAmountHistoryOperationCompleted(object state) {
+            if ((this.GetFirmChangeAmountHistoryCompleted != null)) {
+                InvokeAsyncCompletedEventArgs e = ((InvokeAsyncCompletedEventArgs)(state));
+                this.GetFirmChangeAmountHistoryCompleted(this, new GetFirmChangeAmountHistoryCompletedEventArgs(e.Results, e.Error, e.Cancelled, e.UserState));
+            }
+        }
+
         /// <summary>
         /// The three strings are forwarded in the same order to both branches.
         /// </summary>

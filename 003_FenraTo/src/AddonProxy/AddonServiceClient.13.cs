@@ -993,7 +993,7 @@ namespace FenraTo.AddonProxy {
         
         public void GetFormDefaultParamAsync(string cOptionName, int nReportCode) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                byte mResult = default(byte);
+                byte[] mResult = default(byte[]);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)

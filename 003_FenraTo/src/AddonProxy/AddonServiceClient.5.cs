@@ -37,6 +37,8 @@ namespace FenraTo.AddonProxy {
         public event System.EventHandler<GetFirmMasterCompletedEventArgs> GetFirmMasterCompleted;
         
         public event System.EventHandler<LASClientAutoMarkupCompletedEventArgs> LASClientAutoMarkupCompleted;
+
+        public event System.EventHandler<GetFirmChangeAmountHistoryCompletedEventArgs> GetFirmChangeAmountHistoryCompleted;
         
         public event System.EventHandler<ShortageTradeFileScCompletedEventArgs> ShortageTradeFileScCompleted;
         

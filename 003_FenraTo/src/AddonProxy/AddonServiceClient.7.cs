@@ -80,7 +80,7 @@ namespace FenraTo.AddonProxy {
         }
         public void getUserConfigDetailsAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                byte mResult = default(byte);
+                byte[] mResult = default(byte[]);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)

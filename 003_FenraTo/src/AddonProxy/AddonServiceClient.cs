@@ -454,6 +454,11 @@ namespace FenraTo.AddonProxy
             return base.Channel.LASClientAutoMarkup(FirmNumber, FinancialYear, SecondFimrnumber);
         }
         
+        public Model.clsZipFile GetFirmChangeAmountHistory(string FirmNumber, string FinancialYear, string SecondFimrnumber)
+        {
+            return base.Channel.GetFirmChangeAmountHistory(FirmNumber, FinancialYear, SecondFimrnumber);
+        }
+        
         public Model.clsZipFile ShortageTradeFileSc(System.Collections.Generic.List<Model.ExchSpanMarginSC> lstShortageTrade)
         {
             return base.Channel.ShortageTradeFileSc(lstShortageTrade);

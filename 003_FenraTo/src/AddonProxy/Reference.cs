@@ -437,6 +437,18 @@ namespace FenraTo.AddonProxy {
             }
         }
     }
+    public partial class GetFirmChangeAmountHistoryCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        private object[] results;
+        public GetFirmChangeAmountHistoryCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : 
+                base(error, cancelled, userState) {
+            this.results = results;
+        }
+        public Model.clsZipFile Result {
+            get {
+                return ((Model.clsZipFile)(this.results[0]));
+            }
+        }
+    }
     /// <summary>
     ///Args
     ///</summary>

@@ -8,6 +8,11 @@ namespace FenraTo.DayToDayProxy {
     
     public partial class DayToDayServiceClient : System.ServiceModel.ClientBase<FenraTo.DayToDayProxy.DayToDayService>, FenraTo.DayToDayProxy.DayToDayService {
         
+        // Set by the caller when the refresh is to run; RefereshDataAsync does nothing otherwise.
+        public bool IsLocalCall { get; set; }
+
+        public event EventHandler<RefreshOfflineDataCompletedEventArgs> OnLocaloffline_RefreshOfflineDataCompleted;
+
         public void RefereshDataAsync(System.DateTime previuosDate, object userState) {
             if (this.IsLocalCall)
             {

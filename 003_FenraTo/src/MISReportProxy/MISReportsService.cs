@@ -222,6 +222,10 @@ namespace FenraTo.MISReportProxy {
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:MISReportsService/ExportInspBookofAccountsStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
         Model.clsZipFile ExportInspBookofAccounts(out string tcBookAcFile, out Model.clsZipFile vFileDetail, System.Collections.Generic.List<Model.InspBookofAcctsSC> _listBookAc);
         
+        [System.ServiceModel.OperationContractAttribute(Action="urn:MISReportsService/getOurGainCalc", ReplyAction="urn:MISReportsService/getOurGainCalcResponse")]
+        [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:MISReportsService/getOurGainCalcStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
+        Model.clsZipFile getOurGainCalc(System.DateTime ldStartDate, System.DateTime ldEndDate, int lnReversal);
+        
         [System.ServiceModel.OperationContractAttribute(Action="urn:MISReportsService/GetRMClientDetails", ReplyAction="urn:MISReportsService/GetRMClientDetailsResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(string), Action="urn:MISReportsService/GetRMClientDetailsStringFault", Name="string", Namespace="http://schemas.microsoft.com/2003/10/Serialization/")]
         Model.clsZipFile GetRMClientDetails(string tcStatus, string fileName);

@@ -86,6 +86,11 @@ namespace FenraTo.MISReportProxy
             return base.Channel.ExportInspBookofAccounts(out tcBookAcfile, out vFileDetail, _listBookAc);
         }
 
+        public clsZipFile getOurGainCalc(System.DateTime ldStartDate, System.DateTime ldEndDate, int lnReversal)
+        {
+            return base.Channel.getOurGainCalc(ldStartDate, ldEndDate, lnReversal);
+        }
+
         public clsZipFile GetRMClientDetails(string tcStatus, string fileName)
         {
             return base.Channel.GetRMClientDetails(tcStatus, fileName);

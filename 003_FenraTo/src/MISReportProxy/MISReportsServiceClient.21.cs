@@ -347,7 +347,7 @@ namespace FenraTo.MISReportProxy {
 
         public void DownloadPDFAsync(string DocUrl, long Offset, int BufferSize, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                byte mResult = default(byte);
+                byte[] mResult = default(byte[]);
                 System.Exception _Exception = null;
                 try {
                     mResult = ServiceFactory.CreateMISReportsClient().DownloadPDF(DocUrl, Offset, BufferSize);

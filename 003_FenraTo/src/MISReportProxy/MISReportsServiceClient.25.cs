@@ -99,10 +99,10 @@ namespace FenraTo.MISReportProxy {
                     // With no subscriber the result and any exception are dropped silently. The
                     // check is made at dispatch time, so a handler attached after Run started but
                     // before dispatch still receives the event.
-                    if ((Call.Client._getInstitutionalMarketDifferenceCompleted != null)) {
+                    if ((Call.Client.getInstitutionalMarketDifferenceCompleted != null)) {
                         // The result array holds only the zip result, at index 0. The cancelled
                         // flag is always false because these calls offer no cancellation.
-                        Call.Client._getInstitutionalMarketDifferenceCompleted(Call.Client, new getInstitutionalMarketDifferenceCompletedEventArgs(new object[] {
+                        Call.Client.getInstitutionalMarketDifferenceCompleted(Call.Client, new getInstitutionalMarketDifferenceCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -165,8 +165,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._BusinessVolumeCompleted != null)) {
-                        Call.Client._BusinessVolumeCompleted(Call.Client, new BusinessVolumeCompletedEventArgs(new object[] {
+                    if ((Call.Client.BusinessVolumeCompleted != null)) {
+                        Call.Client.BusinessVolumeCompleted(Call.Client, new BusinessVolumeCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -256,10 +256,10 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._DosBusinessVolumeCompleted != null)) {
+                    if ((Call.Client.DosBusinessVolumeCompleted != null)) {
                         // The result array order is the zip result first, then the output type.
                         // The event args are expected to read the two values by position.
-                        Call.Client._DosBusinessVolumeCompleted(Call.Client, new DosBusinessVolumeCompletedEventArgs(new object[] {
+                        Call.Client.DosBusinessVolumeCompleted(Call.Client, new DosBusinessVolumeCompletedEventArgs(new object[] {
                                         mResult,
                                         p_OutputType}, _Exception, false, Call.userState));
                     }
@@ -325,8 +325,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getAuditCollateralDetailsCompleted != null)) {
-                        Call.Client._getAuditCollateralDetailsCompleted(Call.Client, new getAuditCollateralDetailsCompletedEventArgs(new object[] {
+                    if ((Call.Client.getAuditCollateralDetailsCompleted != null)) {
+                        Call.Client.getAuditCollateralDetailsCompleted(Call.Client, new getAuditCollateralDetailsCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -401,8 +401,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getAuditTransactionChangesCompleted != null)) {
-                        Call.Client._getAuditTransactionChangesCompleted(Call.Client, new getAuditTransactionChangesCompletedEventArgs(new object[] {
+                    if ((Call.Client.getAuditTransactionChangesCompleted != null)) {
+                        Call.Client.getAuditTransactionChangesCompleted(Call.Client, new getAuditTransactionChangesCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -465,8 +465,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getAuditFatcaDetailsCompleted != null)) {
-                        Call.Client._getAuditFatcaDetailsCompleted(Call.Client, new getAuditFatcaDetailsCompletedEventArgs(new object[] {
+                    if ((Call.Client.getAuditFatcaDetailsCompleted != null)) {
+                        Call.Client.getAuditFatcaDetailsCompleted(Call.Client, new getAuditFatcaDetailsCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -528,8 +528,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getAuditJobbingDtlsCompleted != null)) {
-                        Call.Client._getAuditJobbingDtlsCompleted(Call.Client, new getAuditJobbingDtlsCompletedEventArgs(new object[] {
+                    if ((Call.Client.getAuditJobbingDtlsCompleted != null)) {
+                        Call.Client.getAuditJobbingDtlsCompleted(Call.Client, new getAuditJobbingDtlsCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -592,8 +592,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getAuditDeliveryDtlsCompleted != null)) {
-                        Call.Client._getAuditDeliveryDtlsCompleted(Call.Client, new getAuditDeliveryDtlsCompletedEventArgs(new object[] {
+                    if ((Call.Client.getAuditDeliveryDtlsCompleted != null)) {
+                        Call.Client.getAuditDeliveryDtlsCompleted(Call.Client, new getAuditDeliveryDtlsCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -683,9 +683,9 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getFirmTurnplusbrokCompleted != null)) {
+                    if ((Call.Client.getFirmTurnplusbrokCompleted != null)) {
                         // The result array order is the zip result, then the XML file name.
-                        Call.Client._getFirmTurnplusbrokCompleted(Call.Client, new getFirmTurnplusbrokCompletedEventArgs(new object[] {
+                        Call.Client.getFirmTurnplusbrokCompleted(Call.Client, new getFirmTurnplusbrokCompletedEventArgs(new object[] {
                                         mResult,
                                         tcXMLFileName}, _Exception, false, Call.userState));
                     }
@@ -743,8 +743,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._GetChartDataCompleted != null)) {
-                        Call.Client._GetChartDataCompleted(Call.Client, new GetChartDataCompletedEventArgs(new object[] {
+                    if ((Call.Client.GetChartDataCompleted != null)) {
+                        Call.Client.GetChartDataCompleted(Call.Client, new GetChartDataCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -799,8 +799,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getBrOprProfileBasicDtlsCompleted != null)) {
-                        Call.Client._getBrOprProfileBasicDtlsCompleted(Call.Client, new getBrOprProfileBasicDtlsCompletedEventArgs(new object[] {
+                    if ((Call.Client.getBrOprProfileBasicDtlsCompleted != null)) {
+                        Call.Client.getBrOprProfileBasicDtlsCompleted(Call.Client, new getBrOprProfileBasicDtlsCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -863,11 +863,11 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getBranchOptProfileCompleted != null)) {
+                    if ((Call.Client.getBranchOptProfileCompleted != null)) {
                         // The role button list is read from the client when the event is raised,
                         // not from a copy taken in Run. Whatever is on the client at dispatch time
                         // is what the subscriber receives.
-                        Call.Client._getBranchOptProfileCompleted(Call.Client, new getBranchOptProfileCompletedEventArgs(new object[] {
+                        Call.Client.getBranchOptProfileCompleted(Call.Client, new getBranchOptProfileCompletedEventArgs(new object[] {
                                         mResult,
                                         Call.Client.RoleButton}, _Exception, false, Call.userState));
                     }
@@ -924,8 +924,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._BranchOptProfileUpdateCompleted != null)) {
-                        Call.Client._BranchOptProfileUpdateCompleted(Call.Client, new BranchOptProfileUpdateCompletedEventArgs(new object[] {
+                    if ((Call.Client.BranchOptProfileUpdateCompleted != null)) {
+                        Call.Client.BranchOptProfileUpdateCompleted(Call.Client, new BranchOptProfileUpdateCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -985,8 +985,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getITTurnoverReportCompleted != null)) {
-                        Call.Client._getITTurnoverReportCompleted(Call.Client, new getITTurnoverReportCompletedEventArgs(new object[] {
+                    if ((Call.Client.getITTurnoverReportCompleted != null)) {
+                        Call.Client.getITTurnoverReportCompleted(Call.Client, new getITTurnoverReportCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -1060,9 +1060,9 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._DosITTurnoverCompleted != null)) {
+                    if ((Call.Client.DosITTurnoverCompleted != null)) {
                         // The result array order is the zip result, then the output type.
-                        Call.Client._DosITTurnoverCompleted(Call.Client, new DosITTurnoverCompletedEventArgs(new object[] {
+                        Call.Client.DosITTurnoverCompleted(Call.Client, new DosITTurnoverCompletedEventArgs(new object[] {
                                         mResult,
                                         p_OutputType}, _Exception, false, Call.userState));
                     }
@@ -1119,8 +1119,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getChangePymtReqStatusCompleted != null)) {
-                        Call.Client._getChangePymtReqStatusCompleted(Call.Client, new getChangePymtReqStatusCompletedEventArgs(new object[] {
+                    if ((Call.Client.getChangePymtReqStatusCompleted != null)) {
+                        Call.Client.getChangePymtReqStatusCompleted(Call.Client, new getChangePymtReqStatusCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -1183,8 +1183,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._SaveChangePymtReqStatusCompleted != null)) {
-                        Call.Client._SaveChangePymtReqStatusCompleted(Call.Client, new SaveChangePymtReqStatusCompletedEventArgs(new object[] {
+                    if ((Call.Client.SaveChangePymtReqStatusCompleted != null)) {
+                        Call.Client.SaveChangePymtReqStatusCompleted(Call.Client, new SaveChangePymtReqStatusCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }
@@ -1242,8 +1242,8 @@ namespace FenraTo.MISReportProxy {
                 }
 
                 public void RaiseCompleted() {
-                    if ((Call.Client._getClientriskDataCompleted != null)) {
-                        Call.Client._getClientriskDataCompleted(Call.Client, new getClientriskDataCompletedEventArgs(new object[] {
+                    if ((Call.Client.getClientriskDataCompleted != null)) {
+                        Call.Client.getClientriskDataCompleted(Call.Client, new getClientriskDataCompletedEventArgs(new object[] {
                                         mResult}, _Exception, false, Call.userState));
                     }
                 }

@@ -137,5 +137,147 @@ namespace FenraTo.MainReportProxy
             };
             Task.Factory.StartNew(new Action(state.ansy));
         }
+
+        // The state getSettlementmasterAsync captures; ansm runs the call on the worker and raises getSettlementmasterCompleted on the UI thread.
+        private sealed class cer
+        {
+            public int tnAngleSelection;
+            public string tcExchangecode;
+            public string tcBooktypecode;
+            public int tnSettlement;
+            public DateTime tdTranDate;
+            public object userState;
+            public MainReportsServiceClient ansl;
+
+            public void ansm()
+            {
+                Model.clsZipFile mResult = null;
+                string PreTrdDate = default(string);
+                string PreBankDate = default(string);
+                string PreTrd2Date = default(string);
+                string DateSetting = default(string);
+                List<string> RoleButton = default(List<string>);
+                Exception _Exception = null;
+                try
+                {
+                    mResult = ServiceFactory.CreateMainReportsClient().getSettlementmaster(tnAngleSelection, tcExchangecode, tcBooktypecode, tnSettlement, tdTranDate, out PreTrdDate, out PreBankDate, out PreTrd2Date, out DateSetting, out RoleButton);
+                }
+                catch (Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                {
+                    if (ansl.getSettlementmasterCompleted != null)
+                        ansl.getSettlementmasterCompleted(ansl, new getSettlementmasterCompletedEventArgs(new object[] { mResult, PreTrdDate, PreBankDate, PreTrd2Date, DateSetting, RoleButton }, _Exception, false, userState));
+                }));
+            }
+        }
+
+        // The state getSettlementmasterwithtwodatesAsync captures; ansq runs the call on the worker and raises getSettlementmasterwithtwodatesCompleted on the UI thread.
+        private sealed class cet
+        {
+            public int tnAngleSelection;
+            public string tcExchangecode;
+            public string tcBooktypecode;
+            public int tnSettlement;
+            public DateTime tdstartdate;
+            public DateTime tdendDate;
+            public object userState;
+            public MainReportsServiceClient ansp;
+
+            public void ansq()
+            {
+                Model.clsZipFile mResult = null;
+                Exception _Exception = null;
+                try
+                {
+                    mResult = ServiceFactory.CreateMainReportsClient().getSettlementmasterwithtwodates(tnAngleSelection, tcExchangecode, tcBooktypecode, tnSettlement, tdstartdate, tdendDate);
+                }
+                catch (Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                {
+                    if (ansp.getSettlementmasterwithtwodatesCompleted != null)
+                        ansp.getSettlementmasterwithtwodatesCompleted(ansp, new getSettlementmasterwithtwodatesCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            }
+        }
+
+        // The state getOtherFirmSettlementmasterAsync captures; ansu runs the call on the worker and raises getOtherFirmSettlementmasterCompleted on the UI thread.
+        private sealed class cev
+        {
+            public int tnAngleSelection;
+            public string tcExchangecode;
+            public string tcBooktypecode;
+            public int tnSettlement;
+            public DateTime tdTranDate;
+            public string OtherFirmNumber;
+            public object userState;
+            public MainReportsServiceClient anst;
+
+            public void ansu()
+            {
+                Model.clsZipFile mResult = null;
+                Exception _Exception = null;
+                try
+                {
+                    mResult = ServiceFactory.CreateMainReportsClient().getOtherFirmSettlementmaster(tnAngleSelection, tcExchangecode, tcBooktypecode, tnSettlement, tdTranDate, OtherFirmNumber);
+                }
+                catch (Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                {
+                    if (anst.getOtherFirmSettlementmasterCompleted != null)
+                        anst.getOtherFirmSettlementmasterCompleted(anst, new getOtherFirmSettlementmasterCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            }
+        }
+
+        // The state ContclifilterAsync captures; ansy runs the call on the worker and raises ContclifilterCompleted on the UI thread.
+        private sealed class cex
+        {
+            public string tcClientfilter;
+            public DateTime tdTransactiondate;
+            public int tnPrintbouncedcontract;
+            public int tnOnlyfailures;
+            public int tnAnglselection;
+            public int tnEntirecontract;
+            public double tnStartcontractno;
+            public double tnEndcontractno;
+            public string tcContractselfilter;
+            public int tnIgnoresubbroker;
+            public int tnIgnoreeconfirm;
+            public int tnIgnoreFamily;
+            public string tcCashClientFilter;
+            public string tcFutureClientFilter;
+            public string tcDigitalClientFilter;
+            public string tcNameFilter;
+            public object userState;
+            public MainReportsServiceClient ansx;
+
+            public void ansy()
+            {
+                Model.clsZipFile mResult = null;
+                Exception _Exception = null;
+                try
+                {
+                    mResult = ServiceFactory.CreateMainReportsClient().Contclifilter(tcClientfilter, tdTransactiondate, tnPrintbouncedcontract, tnOnlyfailures, tnAnglselection, tnEntirecontract, tnStartcontractno, tnEndcontractno, tcContractselfilter, tnIgnoresubbroker, tnIgnoreeconfirm, tnIgnoreFamily, tcCashClientFilter, tcFutureClientFilter, tcDigitalClientFilter, tcNameFilter);
+                }
+                catch (Exception ex)
+                {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new Action(() =>
+                {
+                    if (ansx.ContclifilterCompleted != null)
+                        ansx.ContclifilterCompleted(ansx, new ContclifilterCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            }
+        }
     }
 }

@@ -182,5 +182,232 @@ namespace FenraTo.MainReportProxy {
 
             System.Threading.Tasks.Task.Factory.StartNew(view.Invoke);
         }
+
+        // The state getBalanceSheetAsync captures; Invoke runs the call on the worker and raises getBalanceSheetCompleted on the UI thread.
+        private sealed class BalanceSheetCall {
+            public int tnAngleselection;
+            public int tnDatasessionid;
+            public string tcMainstring;
+            public string tcSubstring;
+            public System.DateTime tdStartdate;
+            public System.DateTime tdEnddate;
+            public string tcFirmFilter;
+            public string tcProductFilter;
+            public int tnEntireBranch;
+            public string tcBranchfilter;
+            public int tnEntireZone;
+            public string tcZoneFilter;
+            public int tnEntireRegion;
+            public string tcRegionFilter;
+            public int tnEntireExchange;
+            public string tcExchangeCode;
+            public int tnPreviousyearComparision;
+            public string PreFinancialYear;
+            public object userState;
+            public MainReportsServiceClient Client;
+
+            public void Invoke() {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                string tcXMLFileName = default(string);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMainReportsClient().getBalanceSheet(out tcXMLFileName, tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, PreFinancialYear);
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (Client.getBalanceSheetCompleted != null)
+                        Client.getBalanceSheetCompleted(Client, new getBalanceSheetCompletedEventArgs(new object[] { mResult, tcXMLFileName }, _Exception, false, userState));
+                }));
+            }
+        }
+
+        // The state getProfitlossAsync captures; Invoke runs the call on the worker and raises getProfitlossCompleted on the UI thread.
+        private sealed class ProfitlossCall {
+            public int tnAngleselection;
+            public int tnDatasessionid;
+            public string tcMainstring;
+            public string tcSubstring;
+            public System.DateTime tdStartdate;
+            public System.DateTime tdEnddate;
+            public string tcFirmFilter;
+            public string tcProductFilter;
+            public int tnEntireBranch;
+            public string tcBranchfilter;
+            public int tnEntireZone;
+            public string tcZoneFilter;
+            public int tnEntireRegion;
+            public string tcRegionFilter;
+            public int tnEntireExchange;
+            public string tcExchangeCode;
+            public int tnPreviousyearComparision;
+            public string PreFinancialYear;
+            public object userState;
+            public MainReportsServiceClient Client;
+
+            public void Invoke() {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                string tcXMLFileName = default(string);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMainReportsClient().getProfitloss(out tcXMLFileName, tnAngleselection, tnDatasessionid, tcMainstring, tcSubstring, tdStartdate, tdEnddate, tcFirmFilter, tcProductFilter, tnEntireBranch, tcBranchfilter, tnEntireZone, tcZoneFilter, tnEntireRegion, tcRegionFilter, tnEntireExchange, tcExchangeCode, tnPreviousyearComparision, PreFinancialYear);
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (Client.getProfitlossCompleted != null)
+                        Client.getProfitlossCompleted(Client, new getProfitlossCompletedEventArgs(new object[] { mResult, tcXMLFileName }, _Exception, false, userState));
+                }));
+            }
+        }
+
+        // The state getSttClientSearchAsync captures; Invoke runs the call on the worker and raises getSttClientSearchCompleted on the UI thread.
+        private sealed class SttClientSearchCall {
+            public int tnAngleSelection;
+            public string tcFilterString;
+            public int tnIgnoreconfirm;
+            public object userState;
+            public MainReportsServiceClient Client;
+
+            public void Invoke() {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMainReportsClient().getSttClientSearch(tnAngleSelection, tcFilterString, tnIgnoreconfirm);
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (Client.getSttClientSearchCompleted != null)
+                        Client.getSttClientSearchCompleted(Client, new getSttClientSearchCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            }
+        }
+
+        // The state getCourierMasterSearchAsync captures; Invoke runs the call on the worker and raises getCourierMasterSearchCompleted on the UI thread.
+        private sealed class CourierMasterSearchCall {
+            public string tcFilterString;
+            public string tcOptionType;
+            public object userState;
+            public MainReportsServiceClient Client;
+
+            public void Invoke() {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMainReportsClient().getCourierMasterSearch(tcFilterString, tcOptionType);
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (Client.getCourierMasterSearchCompleted != null)
+                        Client.getCourierMasterSearchCompleted(Client, new getCourierMasterSearchCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            }
+        }
+
+        // The state getDebitCreditNoteDetailsAsync captures; Invoke runs the call on the worker and raises getDebitCreditNoteDetailsCompleted on the UI thread.
+        private sealed class DebitCreditNoteDetailsCall {
+            public string tcOpType;
+            public string tcMainstring;
+            public object userState;
+            public MainReportsServiceClient Client;
+
+            public void Invoke() {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMainReportsClient().getDebitCreditNoteDetails(tcOpType, tcMainstring);
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (Client.getDebitCreditNoteDetailsCompleted != null)
+                        Client.getDebitCreditNoteDetailsCompleted(Client, new getDebitCreditNoteDetailsCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            }
+        }
+
+        // The state getCashBankClientAsync captures; Invoke runs the call on the worker and raises getCashBankClientCompleted on the UI thread.
+        private sealed class CashBankClientCall {
+            public string tcMainstring;
+            public object userState;
+            public MainReportsServiceClient Client;
+
+            public void Invoke() {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMainReportsClient().getCashBankClient(tcMainstring);
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (Client.getCashBankClientCompleted != null)
+                        Client.getCashBankClientCompleted(Client, new getCashBankClientCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            }
+        }
+
+        // The state FinancedigitalclifilterAsync captures; Invoke runs the call on the worker and raises FinancedigitalclifilterCompleted on the UI thread.
+        private sealed class FinancedigitalclifilterCall {
+            public string tcClientFilter;
+            public int tnSortorder;
+            public System.DateTime tdStartdate;
+            public System.DateTime tdEnddate;
+            public int tnOnlyclients;
+            public int tnAngleselection;
+            public string tcClientnamefilter;
+            public string tcDigitalprovider;
+            public int tnMergeclientmargin;
+            public int tnPrintacctwithouttran;
+            public int tnIgnoreinactiveclient;
+            public string tcFileLocation;
+            public object userState;
+            public MainReportsServiceClient Client;
+
+            public void Invoke() {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMainReportsClient().Financedigitalclifilter(tcClientFilter, tnSortorder, tdStartdate, tdEnddate, tnOnlyclients, tnAngleselection, tcClientnamefilter, tcDigitalprovider, tnMergeclientmargin, tnPrintacctwithouttran, tnIgnoreinactiveclient, tcFileLocation);
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (Client.FinancedigitalclifilterCompleted != null)
+                        Client.FinancedigitalclifilterCompleted(Client, new FinancedigitalclifilterCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            }
+        }
+
+        // The state GetFinanceDematConfDetailsAsync captures; Invoke runs the call on the worker and raises GetFinanceDematConfDetailsCompleted on the UI thread.
+        private sealed class FinanceDematConfDetailsCall {
+            public object userState;
+            public MainReportsServiceClient Client;
+
+            public void Invoke() {
+                Model.clsZipFile mResult = default(Model.clsZipFile);
+                System.Exception _Exception = null;
+                try {
+                    mResult = ServiceFactory.CreateMainReportsClient().GetFinanceDematConfDetails();
+                }
+                catch (System.Exception ex) {
+                    _Exception = ex;
+                }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (Client.GetFinanceDematConfDetailsCompleted != null)
+                        Client.GetFinanceDematConfDetailsCompleted(Client, new GetFinanceDematConfDetailsCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                }));
+            }
+        }
+
     }
 }

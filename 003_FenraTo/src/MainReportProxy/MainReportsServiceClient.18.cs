@@ -847,11 +847,6 @@ namespace FenraTo.MainReportProxy
             });
         }
 
-        /// <summary>
-        /// The only wrapper whose result local is typed List&lt;Model.ModResult&gt; instead of
-        /// object. Both paths must return that list type for this to compile. The list is still
-        /// boxed into the one-element result array for the event args.
-        /// </summary>
         public void getproductAsync(object userState = null)
         {
             Task.Factory.StartNew(() =>
@@ -860,7 +855,7 @@ namespace FenraTo.MainReportProxy
                 Exception exception = null;
                 // Stays null on failure, in which case only the Error of the event args is
                 // meaningful.
-                List<Model.ModResult> mResult = null;
+                Model.clsZipFile mResult = null;
                 try
                 {
                     if (TwoTier)
@@ -1185,7 +1180,7 @@ namespace FenraTo.MainReportProxy
 
         /// <summary>
         /// Background wrapper for ExportBankAccBal through BLLExportImportExcel, reported through
-        /// ExportBankAccBalCompleted.
+        /// ExportExcBankAccBalCompleted, the operation's event the screens subscribe to.
         /// </summary>
         public void ExportBankAccBalAsync(System.DateTime tdTransactiondate, string tcXmlFile, string tccircularid, string tcDocpath, string tcoptiontype, string cscripcode, object userState = null)
         {
@@ -1193,7 +1188,8 @@ namespace FenraTo.MainReportProxy
             {
                 MainReportsServiceClient myclient;
                 Exception exception = null;
-                object mResult = null;
+                Model.clsZipFile mResult = null;
+                Model.clsZipFile vFileDetail = null;
                 try
                 {
                     if (TwoTier)
@@ -1204,7 +1200,7 @@ namespace FenraTo.MainReportProxy
                     else
                     {
                         myclient = ServiceFactory.CreateMainReportsClient();
-                        mResult = myclient.ExportBankAccBal(tdTransactiondate, tcXmlFile, tccircularid, tcDocpath, tcoptiontype, cscripcode);
+                        mResult = myclient.ExportExcBankAccBal(tdTransactiondate, tcXmlFile, tccircularid, tcDocpath, tcoptiontype, cscripcode, out vFileDetail);
                     }
                 }
                 catch (Exception ex)
@@ -1213,8 +1209,8 @@ namespace FenraTo.MainReportProxy
                 }
                 Application.Current.Dispatcher.BeginInvoke(new Action(() =>
                 {
-                    if (ExportBankAccBalCompleted != null)
-                        ExportBankAccBalCompleted(this, new ExportBankAccBalCompletedEventArgs(new object[] { mResult }, exception, false, userState));
+                    if (ExportExcBankAccBalCompleted != null)
+                        ExportExcBankAccBalCompleted(this, new ExportExcBankAccBalCompletedEventArgs(new object[] { mResult, vFileDetail }, exception, false, userState));
                 }));
             });
         }

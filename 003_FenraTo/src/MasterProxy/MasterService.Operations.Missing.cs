@@ -1658,6 +1658,9 @@ namespace FenraTo.MasterProxy
         [System.ServiceModel.OperationContractAttribute(Action = "http://tempuri.org/MasterService/insertfilefetch", ReplyAction = "http://tempuri.org/MasterService/insertfilefetchResponse")]
         Model.clsZipFile insertfilefetch(double lnRecNo, string tcCalledFor, out System.Collections.Generic.List<string> Role, string CurrCRUDState);
 
+        [System.ServiceModel.OperationContractAttribute(Action = "http://tempuri.org/MasterService/getAtomPaymentGateway", ReplyAction = "http://tempuri.org/MasterService/getAtomPaymentGatewayResponse")]
+        Model.clsZipFile getAtomPaymentGateway();
+
         [System.ServiceModel.OperationContractAttribute(Action = "http://tempuri.org/MasterService/saveAtomPaymentGateway", ReplyAction = "http://tempuri.org/MasterService/saveAtomPaymentGatewayResponse")]
         string saveAtomPaymentGateway(Model.ModAtomPaymentGateway param);
 

@@ -14,9 +14,10 @@ namespace FenraTo.MasterProxy {
         }
         
         public void UpdateUserdefinedrecAsync(string tcClientCode, Model.UserdefinedDetailsSC muserdefined, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                base.Channel.UpdateUserdefinedrec(tcClientCode, muserdefined);
-            });
+            // The operation is UpdateCluserdefined; UpdateCluserdefinedCall (MasterServiceClient.66) runs it and
+            // raises UpdateUserdefinedrecCompleted.
+            UpdateCluserdefinedCall call = new UpdateCluserdefinedCall { Client = this, tcClientCode = tcClientCode, muserdefined = muserdefined, userState = userState };
+            System.Threading.Tasks.Task.Factory.StartNew(call.Run);
         }
         
         public void getMFscripexchangeAsync(Model.modmutualfundSM vmutualfsm, object userState = null) {
@@ -119,7 +120,7 @@ namespace FenraTo.MasterProxy {
         
         public void getrmscatlookupAsync(Model.rmscatlookup rmscat, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                string RoleButton = default(string);
+                string[] RoleButton = default(string[]);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {

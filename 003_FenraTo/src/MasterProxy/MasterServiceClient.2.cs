@@ -284,6 +284,10 @@ namespace FenraTo.MasterProxy {
             return base.Channel.getOtherDetailsMaster();
         }
         
+        public Model.clsZipFile getAtomPaymentGateway() {
+            return base.Channel.getAtomPaymentGateway();
+        }
+        
         public string saveAtomPaymentGateway(Model.ModAtomPaymentGateway param) {
             return base.Channel.saveAtomPaymentGateway(param);
         }

@@ -122,7 +122,7 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
-                        mResult = new BLL.bllClientInformation(CurrentUserObj).getMinor(RecordNo, ref Clientcode_, out ClientName);
+                        mResult = new BLL.bllClientInformation(CurrentUserObj).getMinor(RecordNo, ref Clientcode_, ref ClientName);
                     else
                         mResult = ServiceFactory.CreateMasterClient().getMinor(RecordNo, ref Clientcode_, out ClientName);
                 }

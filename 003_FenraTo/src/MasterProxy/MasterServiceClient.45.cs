@@ -30,14 +30,14 @@ namespace FenraTo.MasterProxy
                     // same shape so that handlers need not know which path ran.
                     if (TwoTier)
                     {
-                        Result = new BLL.bllDebarredEntity(CurrentUserObj).UpdateDebarredEntity(strGridRows, vDebarredEntity);
+                        Result = new BLL.bllDebarredEntity(CurrentUserObj).UpdateDebarredEntity(vDebarredEntity, strGridRows);
                     }
                     else
                     {
                         // A new service client is created for each call and is never closed or
                         // reused here, so each call builds its own channel.
                         serviceClient = ServiceFactory.CreateMasterClient();
-                        Result = serviceClient.UpdateDebarredEntity(strGridRows, vDebarredEntity);
+                        Result = serviceClient.UpdateDebarredEntity(vDebarredEntity, strGridRows);
                     }
                 }
                 catch (System.Exception ex)

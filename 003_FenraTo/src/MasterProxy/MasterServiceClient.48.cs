@@ -5,32 +5,6 @@ using System.Threading;
 
 namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
-        public partial class SetSetupParametersCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Raw results are boxed here by the proxy. The typed getters below cast them back.
-            /// </summary>
-            private object[] results;
-
-            /// <summary>
-            /// The results array is stored as given. Each Result-style getter reads a fixed index,
-            /// so the order the caller packs values in must match the getter indices.
-            /// </summary>
-            public SetSetupParametersCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public string Result {
-                get {
-                    // Any exception captured on the worker thread surfaces here.
-                    // RaiseExceptionIfNecessary throws a TargetInvocationException wrapping it, so
-                    // handlers should check e.Error before reading Result.
-                    this.RaiseExceptionIfNecessary();
-                    // A failed call leaves this entry null, but it is only reached when no error
-                    // was recorded.
-                    return ((string)(this.results[0]));
-                }
-            }
-        }
         public void SetSetupParametersAsync(string CBackupDrive, string CRunDate, string CRunTime, string CHelpOn, string CCity, string CJurisdiction, string CContractBillHeader, string CTradeTimePrint, DateTime DFinancialStartDate, DateTime DFinancialEndDate, string CPrt80132, DateTime DLDStartDate, DateTime DLDEndDate, string CDosPrintout, string CFaYear, string CPangir, string CLastPage, string CFinStatement1, string CFinStatement2, string CFinStatement3, string CFinStatement4, string CFinStatement5, string CSpecial, string CASPEmail, string CNewVersion, string CFinStatement6, string CFinStatement7, string CFinStatement8, string CDMarkSame, string CRoundOffNetAmount, string CTurnOverBrokJV, string CExcludeAuction, string CContractGenerationAttend, string CHDFCepay, string CIgnoreProDR, string CMarginAcrossCompanies, string CHyperThreadedMode, string CWebsite, string CAllowSpecialJV, string CPoaStockAcrossCompanies, string CPartnerShipFirm, string CLDCdslBackOffice, string CLDNsdlBackOffice, string CBillAbove10000, string CDemStatement1, string CDemStatement2, string CDemStatement3, string CDemStatement4, string CProductSeperateBrokerage, long NNbfcNetWorth, int NNbfcClientLimit, long NNbfcMinimumBalance, long NNbfcBreakupValue, string CNFDStartTime, string CNFDEndTime, DateTime DGlobalStartDate, DateTime DGlobalEndDate, string CAsianSegmentAccount, string CChangeMasterAcctPosting, string CMaintainScripwiseCharges, string CEmailId, string CInstitutionBrokerCode, string CSTPPathForFT, string CSTPPathForNsdl, string CStpPathForNseIT, string CCountryNname, int NAllowMultiLogin, int NAllowSingleSession, int NAllowSingleSignOn, int NSMSProvider, string CAsianFOSegmentAccount, string CAsianCurSegmentAccount, string CKraCompanyCode, string CMarStatement1, string CMarStatement2, string CMarStatement3, string CMarStatement4, string CMarStatement5, string COmgeoBrokerAcronym, string CSTPPathForDerFT, string CSTPPathForDerNsdl, string CSTPPathForDerNseIT, string CSTPPathForOmgeoCash, string CSTPPathForOmgeoDer, string COmgeoMachineID, string CNsdlKRACompanyCode, string CDotExKRACompanyCode, string CPathForCams, string Description, string Ccinnumber, string CDelRequestEndTime, string CChequePath, string CNeftPath, string CTransferPath, string cFicode, string cRegioncode, string cBranchcode, string cIpvorgcode, string cEmpCode, System.Double NSEBIMTFNETWORTH, int naspuniqueid, string CIGNOREPANVERIFICATION, string strPledgeRequestTime, string strPledgeReqendTime, int NALTERNETSMSPROVIDER, DateTime DITRSTARTCASHDATE, DateTime DITRENDCASHDATE, DateTime DITRSTARTFODATE, DateTime DITRENDFODATE, DateTime DITRCASHMARKETDATE, DateTime DITRFOMARKETDATE, string strUccregdcutoffTime, string CLDCCMBACKOFFICE, object userState = null) {
                     // Each call gets its own dedicated thread rather than a pool thread. The
                     // lambda captures every argument, so the caller can return at once, and the
@@ -90,47 +64,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class getBankPledgeMasterCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold three values whose order is fixed by the getAsync method below.
-            /// </summary>
-            private object[] results;
-
-            public getBankPledgeMasterCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public Model.clsZipFile Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    // The cast succeeds on null, so an empty result with no error reaches the
-                    // caller as null.
-                    return ((Model.clsZipFile)(this.results[0]));
-                }
-            }
-            
-            /// <summary>
-            /// This value is unboxed straight to int. A null in results[1] would make the cast
-            /// throw, which is why the worker always supplies a default of 0.
-            /// </summary>
-            public int vCount {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((int)(this.results[1]));
-                }
-            }
-            
-            /// <summary>
-            /// The list returned here is the same instance held in the client's RoleButton field at
-            /// dispatch time, not a separate copy.
-            /// </summary>
-            public List<string> RoleButton {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((List<string>)(this.results[2]));
-                }
-            }
-        }
         /// <summary>
         /// vRecordnumber is nullable and is passed through unchanged. AllRecords, SearchRecord and
         /// lcPledgeCode are forwarded as given, so their combined meaning is decided by the
@@ -178,23 +111,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
         
-        public partial class SearchBankPledgeMasterCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold a single zip payload at index 0.
-            /// </summary>
-            private object[] results;
-
-            public SearchBankPledgeMasterCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public Model.clsZipFile Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((Model.clsZipFile)(this.results[0]));
-                }
-            }
-        }
         
         /// <summary>
         /// Both strings are forwarded untouched. Any handling of empty or null search text happens
@@ -229,23 +145,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class BankPledgeUpdateDeleteCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold a single string at index 0.
-            /// </summary>
-            private object[] results;
-
-            public BankPledgeUpdateDeleteCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public string Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((string)(this.results[0]));
-                }
-            }
-        }
         /// <summary>
         /// tcOptionType is passed through as is, and the business layer decides from it whether the
         /// call updates or deletes. The string result is handed to the handler without being
@@ -280,23 +179,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class getBankPledgeScripCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold a single zip payload at index 0.
-            /// </summary>
-            private object[] results;
-
-            public getBankPledgeScripCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public Model.clsZipFile Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((Model.clsZipFile)(this.results[0]));
-                }
-            }
-        }
         
         /// <summary>
         /// tnExchPledge is forwarded as an int code. Its allowed values are defined by the business
@@ -331,23 +213,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class BankPledgeScripSaveCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold a single string at index 0.
-            /// </summary>
-            private object[] results;
-
-            public BankPledgeScripSaveCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public string Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((string)(this.results[0]));
-                }
-            }
-        }
          /// <summary>
          /// tcXmlFile is passed through as a string to both branches. It is neither parsed nor
          /// validated on the client.
@@ -381,37 +246,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class GetBeneficiaryMasterCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold the payload, the count and the role list, in that order.
-            /// </summary>
-            private object[] results;
-
-            public GetBeneficiaryMasterCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public Model.clsZipFile Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((Model.clsZipFile)(this.results[0]));
-                }
-            }
-            
-            public int vCount {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((int)(this.results[1]));
-                }
-            }
-            
-            public List<string> RoleButton {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((List<string>)(this.results[2]));
-                }
-            }
-        }
         
         /// <summary>
         /// Same pattern as the bank pledge loader. The count and the role list come back through
@@ -452,23 +286,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class BeneficiaryMasterDetailsCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold a single zip payload at index 0.
-            /// </summary>
-            private object[] results;
-
-            public BeneficiaryMasterDetailsCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public Model.clsZipFile Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((Model.clsZipFile)(this.results[0]));
-                }
-            }
-        }
         
         /// <summary>
         /// There are no inputs. Only userState is carried through to the completion.
@@ -502,23 +319,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class GetBeneficiaryDetailsCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold a single string at index 0.
-            /// </summary>
-            private object[] results;
-
-            public GetBeneficiaryDetailsCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public string Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((string)(this.results[0]));
-                }
-            }
-        }
         
         /// <summary>
         /// The parameter object is captured by reference. Changing it on the caller's side before
@@ -553,23 +353,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class SearchBeneficiaryMasterCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold a single zip payload at index 0.
-            /// </summary>
-            private object[] results;
-
-            public SearchBeneficiaryMasterCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public Model.clsZipFile Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((Model.clsZipFile)(this.results[0]));
-                }
-            }
-        }
         
         public void SearchBeneficiaryMasterAsync(string lcSearchstring, string lcSubString, object userState = null) {
                     Thread thread = new Thread(delegate() {
@@ -600,34 +383,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class getCTCLterminalDetailsCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold the payload and the role list, in that order.
-            /// </summary>
-            private object[] results;
-
-            public getCTCLterminalDetailsCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public Model.clsZipFile Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((Model.clsZipFile)(this.results[0]));
-                }
-            }
-            
-            /// <summary>
-            /// For this call the role list sits at index 1, not index 2 as in the count-returning
-            /// loaders.
-            /// </summary>
-            public List<string> RoleButton {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((List<string>)(this.results[1]));
-                }
-            }
-        }
         
         /// <summary>
         /// The remote method is named getCTCLterminalDetails, while the in-process one is
@@ -663,23 +418,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class ExProcCTCLterminalCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold a single string at index 0.
-            /// </summary>
-            private object[] results;
-
-            public ExProcCTCLterminalCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public string Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((string)(this.results[0]));
-                }
-            }
-        }
         
         /// <summary>
         /// UserAction is forwarded unchanged alongside the parameter object. The action is chosen
@@ -714,34 +452,6 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class GetDosCTCLTerminalCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold the payload and the output type, in that order.
-            /// </summary>
-            private object[] results;
-
-            public GetDosCTCLTerminalCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public Model.clsZipFile Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((Model.clsZipFile)(this.results[0]));
-                }
-            }
-            
-            /// <summary>
-            /// This is the output-type string set by the call. It is empty when the call failed
-            /// before assigning it, but it is only readable when no error was captured.
-            /// </summary>
-            public string p_OutputType {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((string)(this.results[1]));
-                }
-            }
-        }
         
         /// <summary>
         /// tncopies and tnFileType are forwarded as given. No range check is done on the client.
@@ -781,23 +491,5 @@ namespace FenraTo.MasterProxy {
                     thread.Start();
             }
 
-        public partial class getDirectClientMasterDetailsCompletedEventArgs : AsyncCompletedEventArgs {
-            /// <summary>
-            /// Results hold a single zip payload at index 0.
-            /// </summary>
-            private object[] results;
-
-            public getDirectClientMasterDetailsCompletedEventArgs(object[] results, Exception exception, bool cancelled, object userState) : base(exception, cancelled, userState) {
-                this.results = results;
-            }
-
-            public Model.clsZipFile Result {
-                get {
-                    this.RaiseExceptionIfNecessary();
-                    return ((Model.clsZipFile)(this.results[0]));
-                }
-            }
-            
-        }
     }
 }

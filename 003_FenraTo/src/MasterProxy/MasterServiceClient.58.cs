@@ -691,6 +691,13 @@ namespace FenraTo.MasterProxy {
         }
         #endregion
         #region getClientCount
+        private void RaisegetClientCountCompleted(Model.clsZipFile mResult, int vCount, System.Exception _Exception, object userState) {
+            if ((this.getClientCountCompleted != null))
+            {
+                this.getClientCountCompleted(this, new getClientCountCompletedEventArgs(new object[] {
+                                mResult, vCount}, _Exception, false, userState));
+            }
+        }
         private void OngetClientCountCompleted(System.Nullable<int> CurrentRecord, bool AllRecords, object userState) {
             System.Exception _Exception = null;
             Model.clsZipFile mResult = null;

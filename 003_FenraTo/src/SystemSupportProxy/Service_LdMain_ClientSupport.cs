@@ -420,10 +420,10 @@ public partial class getBankrecoimportDetailCompletedEventArgs : System.Componen
         this.results = results;
     }
     
-    public Model.ModCountryMastSC Result {
+    public Model.clsZipFile Result {
         get {
             this.RaiseExceptionIfNecessary();
-            return ((Model.ModCountryMastSC)(this.results[0]));
+            return ((Model.clsZipFile)(this.results[0]));
         }
     }
 }
@@ -439,10 +439,10 @@ public partial class BankstmtimpoCompletedEventArgs : System.ComponentModel.Asyn
         this.results = results;
     }
     
-    public Model.BankStmtImportSC Result {
+    public Model.clsZipFile Result {
         get {
             this.RaiseExceptionIfNecessary();
-            return ((Model.BankStmtImportSC)(this.results[0]));
+            return ((Model.clsZipFile)(this.results[0]));
         }
     }
 }

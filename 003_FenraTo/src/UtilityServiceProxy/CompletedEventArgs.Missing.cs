@@ -84,6 +84,28 @@ namespace FenraTo.UtilityServiceProxy {
         }
     }
 
+    public class ExportCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        public ExportCompletedEventArgs(object[] results, System.Exception exception, bool cancelled, object userState) : 
+                base(exception, cancelled, userState) {
+            this.results = results;
+        }
+        
+        public Model.clsZipFile Result {
+            get {
+                return ((Model.clsZipFile)(this.results[0]));
+            }
+        }
+        
+        public string tcExportPaths {
+            get {
+                return ((string)(this.results[1]));
+            }
+        }
+    }
+    
     public class ExportsierraCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
         
         private object[] results;

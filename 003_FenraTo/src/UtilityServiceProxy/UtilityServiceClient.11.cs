@@ -25,7 +25,7 @@ namespace FenraTo.UtilityServiceProxy {
 
                 try {
                     if (TwoTier) {
-                        mResult = new LD.BLL.blldpc9fileconversion(CurrentUserObj).getDpc9file(mlistdpc9, ref tcdpc9file, ref vFileDetail);
+                        mResult = new BLL.blldpc9fileconversion(CurrentUserObj).getDpc9file(mlistdpc9, ref tcdpc9file, ref vFileDetail);
                     }
                     else {
                         var TestClient_ = ServiceFactory.CreateUtilityServiceClient();
@@ -55,7 +55,7 @@ namespace FenraTo.UtilityServiceProxy {
                 var tcExportPaths = string.Empty;
                 try {
                     if (TwoTier) {
-                        mResult = new LD.BLL.bllFTDealerMasterExport(CurrentUserObj).Export(tnEntireclients, tcClientcode, tnIgnoreInternetclients, tnTimeselection, tdStartdate, tdEnddate, tcFilepath, tcFilename, tdTodaydate, tnExportactiveclients, tnMapclientacrossdealers, tcExportdatafor, tcFirmfilter, tnCntDealermapping, tnIgnoreprovider, tnDealerHomapping, OptionTyp, tnOnlyFileexport, tcVersionnumber, tnOnlymodified, tncodefilter, out tcExportPaths);
+                        mResult = new BLL.bllFTDealerMasterExport(CurrentUserObj).Export(tnEntireclients, tcClientcode, tnIgnoreInternetclients, tnTimeselection, tdStartdate, tdEnddate, tcFilepath, tcFilename, tdTodaydate, tnExportactiveclients, tnMapclientacrossdealers, tcExportdatafor, tcFirmfilter, tnCntDealermapping, tnIgnoreprovider, tnDealerHomapping, OptionTyp, tnOnlyFileexport, tcVersionnumber, tnOnlymodified, tncodefilter, out tcExportPaths);
                     }
                     else {
                         var TestClient_ = ServiceFactory.CreateUtilityServiceClient();

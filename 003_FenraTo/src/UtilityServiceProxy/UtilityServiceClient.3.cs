@@ -46,6 +46,8 @@ namespace FenraTo.UtilityServiceProxy {
         public event System.EventHandler<getFtOdinMarginDetailsCompletedEventArgs> getFtOdinMarginDetailsCompleted;
 
         public event System.EventHandler<getOdinMarginUploadExportCompletedEventArgs> getOdinMarginUploadExportCompleted;
+        
+        public event System.EventHandler<ExportCompletedEventArgs> ExportCompleted;
 
         public event System.EventHandler<getOdinGridDataCompletedEventArgs> getOdinGridDataCompleted;
         
