@@ -19,6 +19,11 @@ namespace FenraTo
     {
         private sealed partial class AgeingRowReader
         {
+            // The date a row without DOPENINGDATE gets and the active-client threshold the rows are
+            // compared with; both are set by whoever makes the reader (the fields were in no piece).
+            public DateTime dDummyDate1;
+            public double lnActiveClients;
+
             private static string ReadText(XElement xmldata, string name)
             {
                 // A missing element becomes a single space, not null or an empty string. Later

@@ -358,7 +358,7 @@ namespace FenraTo
                             if (e.ExportFile != null && !string.IsNullOrWhiteSpace(e.ExportFile.ZipName))
                             {
                                 ConfirmationWindow cw = new ConfirmationWindow("Would you Wish To Download Blocked & Unblocked client details ?", "Confirmation Window");
-                                cw.WorkDone += (t, a) =>
+                                cw.WorkDone += paraFlag =>
                                 {
                                 };
                                 cw.Show();
@@ -458,7 +458,7 @@ namespace FenraTo
                             BtnEnableDissable(true, true, true, true);
 
                             ConfirmationWindow cw = new ConfirmationWindow("Would you Wish To Download the Csv File ?", "Confirmation Window");
-                            cw.WorkDone += (o, t) =>
+                            cw.WorkDone += paraFlag =>
                             {
                             };
                             cw.Show();

@@ -528,7 +528,7 @@ namespace FenraTo
                           // Status 1 becomes "Completed" and status 2 becomes "Completed - Table
                           // not exist". Any other value shows the generic "PDF File Generation
                           // Completed" text.
-                          _lcSortedList.Where(Y => Y.CCLIENTCODE == item.CLACCOUNT).ToList().ForEach(a => a.CSTATUS = item.Status == 1 ? "Completed" : item.Status == 2 ? "Completed - Table not exist" : TotalFiles);
+                          _lcSortedList.Where(Y => Y.CCLIENTCODE == item.CLACCOUNT).ToList().ForEach(a => a.CSTATUS = item.Status == "1" ? "Completed" : item.Status == "2" ? "Completed - Table not exist" : TotalFiles);
                       }
                   }
                 if (_lcSortedList != null)

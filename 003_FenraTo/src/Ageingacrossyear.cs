@@ -384,6 +384,36 @@ namespace FenraTo
                 loConfWindow.Show();
             }
         }
+
+        /// <summary>
+        /// Written from its caller above (not in the first commit): the loading state stands for
+        /// the progress indicator.
+        /// </summary>
+        private void ShowProgressIndicator(bool show)
+        {
+            IsLoading = show;
+        }
+
+        /// <summary>
+        /// Written from its caller above (not in the first commit): writes the bytes the server sent
+        /// unchanged into the file chosen in objSFD, as the other screens save a clsZipFile.
+        /// </summary>
+        private void SaveFile(SebiblocknewpurchaseCompletedEventArgs e)
+        {
+            try
+            {
+                if (e.Result != null && e.Result.ZipStream != null)
+                {
+                    System.IO.BinaryWriter sw = new System.IO.BinaryWriter(objSFD.OpenFile());
+                    sw.Write(e.Result.ZipStream);
+                    sw.Close();
+                }
+            }
+            finally
+            {
+                ShowProgressIndicator(false);
+            }
+        }
         #endregion
     }
 }

@@ -6,6 +6,7 @@ using AppControls;
 using DevExpress.Mvvm.Native;
 using FenraTo.DuplexProxy;
 using FenraTo.LDErrorWriter;
+using FenraTo.Web.Reports;
 
 namespace FenraTo
 {

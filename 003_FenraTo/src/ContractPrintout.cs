@@ -507,7 +507,7 @@ namespace FenraTo {
                 mClient.getSettlementmasterCompleted += (sr, srvResult) =>
                 {
                     grdCntrctDtls.ShowLoadingPanel = false;
-                    if (ReportProxy.Methods.ErrorHandle(srvResult.Error))
+                    if (DeCompressor.ErrorHandle(srvResult.Error))
                     {
                         grdCntrctDtls.ItemsSource = srvResult.Result;
                         // The first settlement row is focused and selected once the data arrives.

@@ -268,7 +268,7 @@ namespace FenraTo
         {
             // Yes saves the current inputs as defaults, No deletes any saved defaults, and Cancel
             // leaves them untouched. All three return true.
-            ErrorWindow.Result csd = MessageHelper.Show("Do you want to Save ?", Common.Definitions.sCaption, MsgBoxBtnType.YesNoCancel, "");
+            ErrorWindow.Result csd = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.YesNoCancel, "");
            
             if (csd == ErrorWindow.Result.YES)
             {
@@ -306,7 +306,7 @@ namespace FenraTo
                 // The settings object is serialized to bytes before saving, so a renamed or
                 // removed property on riskfactorsSetting can affect how previously saved defaults
                 // load.
-                byte[] cs = Common.ServerSerialization.Client.Serialize(_riskdefaultset);
+                byte[] cs = ServerSerialization.Client.Serialize(_riskdefaultset);
 
                 new CommonAsyncMethods().SaveDefSetting(tcOption.Substring(2), cs);
 
@@ -346,73 +346,51 @@ namespace FenraTo
                     return;
 
                 Stream stream;
-                // On the Silverlight path the received bytes are written exactly as they arrive,
-                // without decompressing; the desktop path decompresses them first.
-                if (this.IsSilverlight)
+                // The desktop program reads the bytes as the serializer wrote them (the Silverlight
+                // branch of another version is dropped).
+                // The deserialized payload is either text, written as UTF-8 without a
+                // byte-order mark, or raw bytes in a MemoryStream, written unchanged. Any
+                // other type leaves the created file empty.
+                object data = ServerSerialization.Client.Deserialize(lcZipStream);
+
+                SaveFileDialog svDialog = new SaveFileDialog
                 {
-                    DevExpress.Xpf.Core.Native.SaveFileDialog _dlg = new DevExpress.Xpf.Core.Native.SaveFileDialog();
-                    _dlg.Filter = Common.Definitions.sFileType;
-                    _dlg.DefaultFileName = lcFileName;
+                    Filter = "Tab delimted File(*.txt)|*.txt|Csv File(*.csv)|*.csv",
+                    DefaultFileName = lcFileName
+                };
 
-                    _dlg.ShowDialog();
+                if (svDialog.ShowDialog() == true)
+                {
+                    // File.Create overwrites an existing file of the same name without asking
+                    // again; the save dialog is the only confirmation.
+                    stream = File.Create(svDialog.FileName);
 
-                    // An empty SafeFileName is taken to mean the dialog was cancelled, so nothing
-                    // is written.
-                    if (_dlg.SafeFileName == "")
-                        return;
+                    if (data is StringBuilder)
+                    {
 
-                    IsBusy = true;
-                    stream = _dlg.OpenFile();
-                    stream.Write(lcZipStream, 0, lcZipStream.Length);
+                        var xl = data as StringBuilder;
+                        // The BOM is left out so the first header cell of the text file does
+                        // not begin with hidden marker bytes.
+                        System.Text.UTF8Encoding utf8WithoutBom = new System.Text.UTF8Encoding(false);
+                        StreamWriter sw = new StreamWriter(stream, utf8WithoutBom);
+                        sw.Write(xl.ToString());
+                        sw.Flush();
+                        sw.Close();
+                    }
+                    else if (data is MemoryStream)
+                    {
+                        MemoryStream ms = data as MemoryStream;
+                        var xl = data as MemoryStream;
+                        byte[] bytes = ms.ToArray();
+
+                        // Encoding to Base64 and decoding again gives back the same bytes, so
+                        // the file holds exactly the MemoryStream contents.
+                        byte[] cs_data = Convert.FromBase64String(Convert.ToBase64String(bytes));
+                        stream.Write(cs_data, 0, cs_data.Length);
+                    }
                     stream.Close();
                 }
-                else
-                {
-                    // The decompressed payload is either text, written as UTF-8 without a
-                    // byte-order mark, or raw bytes in a MemoryStream, written unchanged. Any
-                    // other type leaves the created file empty.
-                    object data = lcZipStream.DeCompressToPlain();
-
-                    SaveFileDialog svDialog = new SaveFileDialog
-                    {
-                        Filter = "Tab delimted File(*.txt)|*.txt|Csv File(*.csv)|*.csv",
-                        DefaultFileName = lcFileName
-                    };
-
-                    if (svDialog.ShowDialog() == System.Windows.Forms.DialogResult.OK)
-                    {
-                        // File.Create overwrites an existing file of the same name without asking
-                        // again; the save dialog is the only confirmation.
-                        stream = File.Create(svDialog.FileName);
-
-                        if (data is StringBuilder)
-                        {
-
-                            var xl = data as StringBuilder;
-                            // The BOM is left out so the first header cell of the text file does
-                            // not begin with hidden marker bytes.
-                            System.Text.UTF8Encoding utf8WithoutBom = new System.Text.UTF8Encoding(false);
-                            StreamWriter sw = new StreamWriter(stream, utf8WithoutBom);
-                            sw.Write(xl.ToString());
-                            sw.Flush();
-                            sw.Close();
-                        }
-                        else if (data is MemoryStream)
-                        {
-                            MemoryStream ms = data as MemoryStream;
-                            var xl = data as MemoryStream;
-                            byte[] bytes = ms.ToArray();
-                            foreach (string sReplace in Common.ServerSerialization.aReplace)
-                                System.Text.RegularExpressions.Regex.Replace(Convert.ToBase64String(bytes), sReplace, "");
-
-                            // Encoding to Base64 and decoding again gives back the same bytes, so
-                            // the file holds exactly the MemoryStream contents.
-                            byte[] cs_data = Convert.FromBase64String(Convert.ToBase64String(bytes));
-                            stream.Write(cs_data, 0, cs_data.Length);
-                        }
-                        stream.Close();
-                    }
-                }
+            
             };
             cmsgBox.Show();
         }

@@ -2226,7 +2226,8 @@ public MarginStatusDeclaration()
             lytUdsRange = lytToName = lytTo = lytSpecialMessage = lytRepSlctn = lytRangeUDS = lytFromName = lytFrom = lytFileName = lytEntireAc = lytAlphSlctn = null;
             tbItmPage = tbExportStatus = tbExportPage = tbEmailDetails = null;
             tbCntlMain.Items.Clear(); tbCntlMain.DataContext = null; tbCntlMain = null;
-            txtFrom = txtFromName = txtTo = txtToName = txtUdsSelection = null;
+            txtFrom = txtTo = null;
+            txtFromName = txtToName = txtUdsSelection = null;
             if (ZipFileName != null)
             {
                 ZipFileName.Clear();

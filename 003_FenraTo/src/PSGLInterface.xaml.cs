@@ -795,7 +795,7 @@ namespace FenraTo
                         // The payload deserializes to three files in a fixed order: list[0] is the
                         // TRNARC file, list[1] the BEBAL file and list[2] the ACCOUNT file. A
                         // shorter list throws when that index is reached.
-                        List<ListContainer> list = (List<ListContainer>)ServerSerialization.Client.Deserialize(loImageStream);
+                        List<ListContainer> list = (List<ListContainer>)ServerSerialization.Client.Deserialize(loImageStream.ToArray());
 
                         // Each file is offered in turn with its own prompt. Declining one still
                         // offers the next.

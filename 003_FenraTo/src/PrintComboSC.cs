@@ -51,7 +51,7 @@ namespace FenraTo
 
             // Checked on every call, so the extra "EntirePdf" entry appears whenever the current
             // option type matches, whatever T is.
-            if (BillPrintOption.loOptionType == nameof(LoanTypes.brVyajBadlaS2680)) {
+            if (BillPrintOption.loOptionType == "brVyajBadlaS2680") {
                 ComboBoxData data = new ComboBoxData { CValueMember = "EntirePdf", DisplayMember = "Entire PDF" };
                 source.Add(data);
             }

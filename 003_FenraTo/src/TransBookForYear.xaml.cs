@@ -153,7 +153,7 @@ namespace FenraTo
                             // combo lists each type once.
                             lBooktype.AddRange(DeCompressor.Execute<List<Booktype>>(mList[1].ListItem).Where(BookType => BookType.Code == cbcExchSelectedItem.CODE).ToList().Distinct());
                         }
-                        List<Booktype> tmpBooktype = lBooktype.GroupBy(p => p.BookType, (g) => g.First()).OrderBy(s => s.BookType).ToList();
+                        List<Booktype> tmpBooktype = lBooktype.GroupBy(p => p.BookType, (key, g) => g.First()).OrderBy(s => s.BookType).ToList();
                         cbcBookType.ItemsSource = tmpBooktype;
 
                         cbcBookType.DisplayMember = "BookType";

@@ -324,24 +324,24 @@ namespace FenraTo
                 DateTime ldtFromDate = DateTime.Now;
                 DateTime ldtToDate = DateTime.Now;
 
-                // An 8-character display text, such as "05/04/24", is read with a two-digit year.
-                // Anything else is read as dd/MM/yyyy.
+                // An 8-character display text, such as "05/04/24", is widened to a four-digit year
+                // by year4Dig first, so both forms are read as dd/MM/yyyy.
                 if (dtxtDateFrom.DisplayText.Length == 8)
                 {
-                    ldtFromDate = DateTime.ParseExact(dtxtDateFrom.DisplayText.year4Dig(), "dd/MM/yy", new CultureInfo("en-GB"));
+                    ldtFromDate = DateTime.ParseExact(Helper.year4Dig(dtxtDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 }
                 else
                 {
-                    ldtFromDate = DateTime.ParseExact(dtxtDateFrom.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    ldtFromDate = DateTime.ParseExact(Helper.year4Dig(dtxtDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 }
 
                 if (dtxtDateTo.DisplayText.Length == 8)
                 {
-                    ldtToDate = DateTime.ParseExact(dtxtDateTo.DisplayText.year4Dig(), "dd/MM/yy", new CultureInfo("en-GB"));
+                    ldtToDate = DateTime.ParseExact(Helper.year4Dig(dtxtDateTo.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 }
                 else
                 {
-                    ldtToDate = DateTime.ParseExact(dtxtDateTo.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    ldtToDate = DateTime.ParseExact(Helper.year4Dig(dtxtDateTo.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 }
 
                 // The global setup dates set the outer limits for both From and To.
@@ -478,8 +478,8 @@ namespace FenraTo
                 if (tcBooktypecode.Length > 2)
                     tcBooktypecode = tcBooktypecode.Substring(0, tcBooktypecode.Length - 1);
 
-                ltDateFromDate = DateTime.ParseExact(dtxtDateFrom.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                ltDateToDate = DateTime.ParseExact(dtxtDateTo.DisplayText.year4Dig(), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                ltDateFromDate = DateTime.ParseExact(Helper.year4Dig(dtxtDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                ltDateToDate = DateTime.ParseExact(Helper.year4Dig(dtxtDateTo.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
 
                 // When every exchange in the list is ticked, the request is sent as Entire
                 // Exchange with an empty code list.

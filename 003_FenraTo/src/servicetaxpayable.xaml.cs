@@ -1183,7 +1183,7 @@ namespace FenraTo
                 // The report reads its data file by the name given in tcDataFileName, so the zip
                 // is unpacked first. The name is passed without ".zip".
                 DeCompressor.UnZipFile(loCLSZip, ".xml", false);
-                RptServicetaxPayble loCompiledReport = new FenraTo.Web.Reports.RptServicetaxPayble();
+                FenraTo.Web.Reports.RptServicetaxPayble loCompiledReport = new FenraTo.Web.Reports.RptServicetaxPayble();
                 loCompiledReport.Parameters["pcTelnoFen"].Value = CurrentCompany.Telnofen;
                 loCompiledReport.Parameters["pcFinancialYear"].Value = CurrentCompany.FinancialYear;
                 loCompiledReport.Parameters["pcCompanyAdd"].Value = CurrentCompany.address1;

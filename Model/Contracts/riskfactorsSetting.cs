@@ -29,16 +29,16 @@ namespace Model
         public string ccboExchange { get; set; }
 
         [DataMember]
-        public string nchkCrBalInt { get; set; }
+        public bool nchkCrBalInt { get; set; }
 
         [DataMember]
-        public string nchkExclFO { get; set; }
+        public bool nchkExclFO { get; set; }
 
         [DataMember]
-        public string nchkSetOffCash { get; set; }
+        public bool nchkSetOffCash { get; set; }
 
         [DataMember]
-        public string nchkSetoffBal { get; set; }
+        public bool nchkSetoffBal { get; set; }
 
         [DataMember]
         public string ntxtIntAbove { get; set; }

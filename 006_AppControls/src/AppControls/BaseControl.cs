@@ -419,6 +419,32 @@ namespace AppControls
                     }
                 }));
         }
+
+        /// <summary>
+        /// Applies a screen's saved "DisableCtrl" setting (written from its callers: the source is not
+        /// in the first commit). When disable is true, every named editor of the screen is disabled
+        /// except those listed, comma-separated, in exceptNames (the day's inputs such as the
+        /// transaction date); with false nothing changes. menuId names the screen; it is not used here.
+        /// </summary>
+        public static void DisableCtrl(FrameworkElement screen, bool disable, string menuId, string exceptNames)
+        {
+            if (screen == null || !disable)
+                return;
+            HashSet<string> except = new HashSet<string>((exceptNames ?? string.Empty).Split(',').Select(x => x.Trim()));
+            DisableEditors(screen, except);
+        }
+
+        private static void DisableEditors(DependencyObject parent, HashSet<string> except)
+        {
+            foreach (object child in LogicalTreeHelper.GetChildren(parent))
+            {
+                DevExpress.Xpf.Editors.BaseEdit edit = child as DevExpress.Xpf.Editors.BaseEdit;
+                if (edit != null && !string.IsNullOrEmpty(edit.Name) && !except.Contains(edit.Name))
+                    edit.IsEnabled = false;
+                if (child is DependencyObject)
+                    DisableEditors((DependencyObject)child, except);
+            }
+        }
         #endregion
         #region ShowWaitHint Functions
         /// <summary>

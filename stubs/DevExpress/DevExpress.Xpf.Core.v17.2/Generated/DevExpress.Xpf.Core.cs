@@ -54,7 +54,7 @@ namespace DevExpress.Xpf.Core
     public partial class FloatingContainerParameters
     {
         public string Title { get; set; }
-        public System.Action<bool?> ClosedDelegate { get; set; }
+        public DialogClosedDelegate ClosedDelegate { get; set; }
         public bool AllowSizing { get; set; }
         public bool ShowModal { get; set; }
     }

@@ -1,0 +1,29 @@
+// The source of this screen is not in the first commit: only the menu names it (Menupage-Process.cs, brGeneralMas1896, brGeneralMas2787),
+// and its layout and code are nowhere in the repository (service operations or data contracts of the same name
+// in the proxies and Model show no screen). It is written as the plainest screen of the
+// kind its neighbours are (a BaseControl); the menu item opens it empty and does not work.
+using System.Windows.Controls;
+using AppControls;
+
+namespace FenraTo.Master.GeneralMaster
+{
+    public partial class EmployerMaster : BaseControl, IBaseControl
+    {
+        // The menu id the screen was opened with.
+        private string tcOption = null;
+
+        public EmployerMaster(string Option)
+        {
+            InitializeComponent();
+            tcOption = Option;
+        }
+
+        public string GetTitle() { return "Employer Master"; }
+
+        public Control DefaultFocusableControl { get { return null; } }
+
+        public void Dispose()
+        {
+        }
+    }
+}
