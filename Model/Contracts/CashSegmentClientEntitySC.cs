@@ -105,5 +105,105 @@ namespace Model
             get { return m_ProductCode; }
             set { SetValue(ref m_ProductCode, value, "ProductCode"); }
         }
+    
+
+        private int m_ClientAngleSelection;
+
+        [DataMember]
+        public int ClientAngleSelection
+        {
+            get { return m_ClientAngleSelection; }
+            set { SetValue(ref m_ClientAngleSelection, value, "ClientAngleSelection"); }
+        }
+
+        private string m_OptionType;
+
+        [DataMember]
+        public string OptionType
+        {
+            get { return m_OptionType; }
+            set { SetValue(ref m_OptionType, value, "OptionType"); }
+        }
+
+        private string m_tcFileName;
+
+        [DataMember]
+        public string tcFileName
+        {
+            get { return m_tcFileName; }
+            set { SetValue(ref m_tcFileName, value, "tcFileName"); }
+        }
+
+        private string m_SelectedExchange;
+
+        [DataMember]
+        public string SelectedExchange
+        {
+            get { return m_SelectedExchange; }
+            set { SetValue(ref m_SelectedExchange, value, "SelectedExchange"); }
+        }
+
+        private string m_SelectedBookType;
+
+        [DataMember]
+        public string SelectedBookType
+        {
+            get { return m_SelectedBookType; }
+            set { SetValue(ref m_SelectedBookType, value, "SelectedBookType"); }
+        }
+
+        private string m_SelectedSettlement;
+
+        [DataMember]
+        public string SelectedSettlement
+        {
+            get { return m_SelectedSettlement; }
+            set { SetValue(ref m_SelectedSettlement, value, "SelectedSettlement"); }
+        }
+
+        private int m_PageSkipPerClient;
+
+        [DataMember]
+        public int PageSkipPerClient
+        {
+            get { return m_PageSkipPerClient; }
+            set { SetValue(ref m_PageSkipPerClient, value, "PageSkipPerClient"); }
+        }
+
+        private int m_NoOfCopies;
+
+        [DataMember]
+        public int NoOfCopies
+        {
+            get { return m_NoOfCopies; }
+            set { SetValue(ref m_NoOfCopies, value, "NoOfCopies"); }
+        }
+
+        private string m_FIBSACCT;
+
+        [DataMember]
+        public string FIBSACCT
+        {
+            get { return m_FIBSACCT; }
+            set { SetValue(ref m_FIBSACCT, value, "FIBSACCT"); }
+        }
+
+        private string m_ClientFilter;
+
+        [DataMember]
+        public string ClientFilter
+        {
+            get { return m_ClientFilter; }
+            set { SetValue(ref m_ClientFilter, value, "ClientFilter"); }
+        }
+
+        private string m_EntirePDFFileName;
+
+        [DataMember]
+        public string EntirePDFFileName
+        {
+            get { return m_EntirePDFFileName; }
+            set { SetValue(ref m_EntirePDFFileName, value, "EntirePDFFileName"); }
+        }
     }
 }
