@@ -9,5 +9,9 @@ namespace Model
     {
         [DataMember]
         public string CCLIENTCODE { get; set; }
+    
+
+        [DataMember]
+        public double NCHARGEAMOUNT { get; set; }
     }
 }

@@ -89,7 +89,7 @@ namespace Model
         public string cvoterid { get; set; }
 
         [DataMember]
-        public string perverify { get; set; }
+        public int perverify { get; set; }
 
         [DataMember]
         public string stptrade { get; set; }

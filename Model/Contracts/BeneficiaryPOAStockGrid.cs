@@ -11,13 +11,13 @@ namespace Model
         public string ClientName { get; set; }
 
         [DataMember]
-        public string FactoredValue { get; set; }
+        public double FactoredValue { get; set; }
 
         [DataMember]
         public string ScripName { get; set; }
 
         [DataMember]
-        public string Valuation { get; set; }
+        public double Valuation { get; set; }
 
         [DataMember]
         public string BenCusaQty { get; set; }

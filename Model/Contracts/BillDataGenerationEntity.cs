@@ -197,7 +197,7 @@ namespace Model
         public string DelBrokIgnoreScripSeperate { get; set; }
 
         [DataMember]
-        public string FromDate { get; set; }
+        public DateTime FromDate { get; set; }
 
         [DataMember]
         public string NewGuidLines { get; set; }
@@ -254,10 +254,10 @@ namespace Model
         public string OrderFlag { get; set; }
 
         [DataMember]
-        public string ToDate { get; set; }
+        public DateTime ToDate { get; set; }
 
         [DataMember]
-        public string TransactionDate { get; set; }
+        public DateTime TransactionDate { get; set; }
 
         [DataMember]
         public string WAPOPERATION { get; set; }

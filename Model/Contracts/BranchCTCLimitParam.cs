@@ -20,13 +20,13 @@ namespace Model
         public long increditupto { get; set; }
 
         [DataMember]
-        public string incrnetavailablemargin { get; set; }
+        public decimal incrnetavailablemargin { get; set; }
 
         [DataMember]
         public long indebitupto { get; set; }
 
         [DataMember]
-        public string indrnetavailablemargin { get; set; }
+        public decimal indrnetavailablemargin { get; set; }
 
         [DataMember]
         public int inproductcode { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class BranchMasterSC
     {
         [DataMember]
-        public string CLOSEDATE { get; set; }
+        public DateTime CLOSEDATE { get; set; }
 
         [DataMember]
         public string ACTIVE { get; set; }
@@ -23,6 +23,6 @@ namespace Model
         public string NRECORDNO { get; set; }
 
         [DataMember]
-        public string OPENDATE { get; set; }
+        public DateTime OPENDATE { get; set; }
     }
 }

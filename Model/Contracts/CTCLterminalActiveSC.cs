@@ -113,16 +113,16 @@ namespace Model
         public string CVSATLEASEDLINEID { get; set; }
 
         [DataMember]
-        public string DCTCLIDALLOTEMENTDATE { get; set; }
+        public DateTime DCTCLIDALLOTEMENTDATE { get; set; }
 
         [DataMember]
-        public string DCTCLIDDISABLEDATE { get; set; }
+        public DateTime DCTCLIDDISABLEDATE { get; set; }
 
         [DataMember]
-        public string DDATEOFBIRTH { get; set; }
+        public DateTime DDATEOFBIRTH { get; set; }
 
         [DataMember]
-        public string DNCFMVALIDUPTO { get; set; }
+        public DateTime DNCFMVALIDUPTO { get; set; }
 
         [DataMember]
         public string NCTCLPINCODE { get; set; }

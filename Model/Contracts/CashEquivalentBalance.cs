@@ -11,7 +11,7 @@ namespace Model
         public string CommExch { get; set; }
 
         [DataMember]
-        public string DTRANSDATE { get; set; }
+        public DateTime DTRANSDATE { get; set; }
 
         [DataMember]
         public DateTime DTRANSACTIONDT { get; set; }

@@ -61,10 +61,10 @@ namespace Model
             set { SetValue(ref m_NENTIREPRODUCT, value, "NENTIREPRODUCT"); }
         }
 
-        private int m_OptOption;
+        private int? m_OptOption;
 
         [DataMember]
-        public int OptOption
+        public int? OptOption
         {
             get { return m_OptOption; }
             set { SetValue(ref m_OptOption, value, "OptOption"); }

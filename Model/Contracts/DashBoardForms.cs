@@ -172,6 +172,24 @@ namespace Model
         [EnumMember]
         UltimateDeliveryStatus,
         [EnumMember]
-        WorkingSheetScreen
+        WorkingSheetScreen,
+        [EnumMember]
+        ClientInfo,
+        [EnumMember]
+        UltimateDlvSts,
+        [EnumMember]
+        BeneficiaryHol,
+        [EnumMember]
+        Brokeragestatemt,
+        [EnumMember]
+        Margin,
+        [EnumMember]
+        GlobalCash,
+        [EnumMember]
+        GlobalDerivetive,
+        [EnumMember]
+        Risksheil,
+        [EnumMember]
+        SEBIMTFRPT
     }
 }

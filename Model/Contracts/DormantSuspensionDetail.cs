@@ -8,16 +8,16 @@ namespace Model
     public class DormantSuspensionDetail
     {
         [DataMember]
-        public string DCLIENTSTATUSFROM { get; set; }
+        public DateTime DCLIENTSTATUSFROM { get; set; }
 
         [DataMember]
-        public string DCLIENTSTATUSTO { get; set; }
+        public DateTime DCLIENTSTATUSTO { get; set; }
 
         [DataMember]
-        public string DOPENINGFROM { get; set; }
+        public DateTime DOPENINGFROM { get; set; }
 
         [DataMember]
-        public string DOPENINGTO { get; set; }
+        public DateTime DOPENINGTO { get; set; }
 
         [DataMember]
         public int NENTIRECLSTATUS { get; set; }

@@ -4,8 +4,8 @@ using System.Runtime.Serialization;
 
 namespace Model
 {
-    [DataContract]
-    public class FinanceGridCriteriaList
+    [CollectionDataContract]
+    public class FinanceGridCriteriaList : List<FinanceGridCriteria>
     {
     }
 }

@@ -4,8 +4,8 @@ using System.Runtime.Serialization;
 
 namespace Model
 {
-    [DataContract]
-    public class FinancialCriteriaList
+    [CollectionDataContract]
+    public class FinancialCriteriaList : List<FinancialCriteria>
     {
     }
 }

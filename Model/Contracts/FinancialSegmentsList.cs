@@ -4,8 +4,8 @@ using System.Runtime.Serialization;
 
 namespace Model
 {
-    [DataContract]
-    public class FinancialSegmentsList
+    [CollectionDataContract]
+    public class FinancialSegmentsList : List<FinancialSegments>
     {
     }
 }

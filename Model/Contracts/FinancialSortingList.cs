@@ -4,8 +4,8 @@ using System.Runtime.Serialization;
 
 namespace Model
 {
-    [DataContract]
-    public class FinancialSortingList
+    [CollectionDataContract]
+    public class FinancialSortingList : List<FinancialSorting>
     {
     }
 }

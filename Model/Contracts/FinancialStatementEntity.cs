@@ -26,10 +26,10 @@ namespace Model
         public string ClientCode { get; set; }
 
         [DataMember]
-        public int CrAmt { get; set; }
+        public double CrAmt { get; set; }
 
         [DataMember]
-        public int DrAmt { get; set; }
+        public double DrAmt { get; set; }
 
         [DataMember]
         public string SpecialString { get; set; }

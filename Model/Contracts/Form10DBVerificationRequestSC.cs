@@ -11,10 +11,10 @@ namespace Model
         public string strFirmNumber { get; set; }
 
         [DataMember]
-        public string dtEndDate { get; set; }
+        public DateTime dtEndDate { get; set; }
 
         [DataMember]
-        public string dtStartDate { get; set; }
+        public DateTime dtStartDate { get; set; }
 
         [DataMember]
         public int intIgnoreFirmNumber { get; set; }

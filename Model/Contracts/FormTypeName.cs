@@ -198,6 +198,8 @@ namespace Model
         [EnumMember]
         NSTMPFILE,
         [EnumMember]
-        SPICEIMPSSPMFILE
+        SPICEIMPSSPMFILE,
+        [EnumMember]
+        Screen
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string CCLIENTCODE { get; set; }
 
         [DataMember]
-        public string DTRANSACTIONDATE { get; set; }
+        public DateTime DTRANSACTIONDATE { get; set; }
 
         [DataMember]
         public string CADDRESS1 { get; set; }

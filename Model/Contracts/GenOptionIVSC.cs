@@ -137,7 +137,7 @@ namespace Model
         public string CCLIENTPAYCATEGORY { get; set; }
 
         [DataMember]
-        public string NCHARGEBROKERAGECESS { get; set; }
+        public int NCHARGEBROKERAGECESS { get; set; }
 
         [DataMember]
         public int NIGNOREOFFLINEACTIVITY { get; set; }

@@ -71,7 +71,7 @@ namespace Model
         public int NSTKPICKUP { get; set; }
 
         [DataMember]
-        public string StartSlipNumber { get; set; }
+        public int StartSlipNumber { get; set; }
 
         [DataMember]
         public string cTransferReason { get; set; }
@@ -95,7 +95,7 @@ namespace Model
         public string DisableCtrl { get; set; }
 
         [DataMember]
-        public string EndSlipNumber { get; set; }
+        public int EndSlipNumber { get; set; }
 
         [DataMember]
         public int MaxEntries { get; set; }

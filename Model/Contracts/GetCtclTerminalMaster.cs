@@ -30,5 +30,9 @@ namespace Model
 
         [DataMember]
         public string icuact { get; set; }
+    
+
+        [DataMember]
+        public string ClientName { get; set; }
     }
 }

@@ -62,7 +62,7 @@ namespace Model
         public string DEMAT { get; set; }
 
         [DataMember]
-        public string EXPIRYDATE { get; set; }
+        public DateTime EXPIRYDATE { get; set; }
 
         [DataMember]
         public string FOPERIOD { get; set; }

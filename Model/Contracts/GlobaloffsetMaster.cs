@@ -26,7 +26,7 @@ namespace Model
         public bool nSelect { get; set; }
 
         [DataMember]
-        public string NPRODUCTCODE { get; set; }
+        public int NPRODUCTCODE { get; set; }
 
         [DataMember]
         public string CFIRSTEXCHANGE { get; set; }

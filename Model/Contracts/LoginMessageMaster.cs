@@ -11,10 +11,10 @@ namespace Model
         public string LoginMessage { get; set; }
 
         [DataMember]
-        public string tdEnddt { get; set; }
+        public DateTime tdEnddt { get; set; }
 
         [DataMember]
-        public string tdStartdt { get; set; }
+        public DateTime tdStartdt { get; set; }
 
         [DataMember]
         public string cLoginmessageFor { get; set; }

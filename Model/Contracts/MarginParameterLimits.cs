@@ -14,7 +14,7 @@ namespace Model
         public bool IsSelected { get; set; }
 
         [DataMember]
-        public string GEMultiplier { get; set; }
+        public double GEMultiplier { get; set; }
 
         [DataMember]
         public string rowState { get; set; }
@@ -74,7 +74,7 @@ namespace Model
         public bool Check { get; set; }
 
         [DataMember]
-        public string periodicity { get; set; }
+        public int periodicity { get; set; }
 
         [DataMember]
         public string BEMultiplier { get; set; }

@@ -41,6 +41,6 @@ namespace Model
         public string CPICKUPPERSON { get; set; }
 
         [DataMember]
-        public string DCOURIERDATE { get; set; }
+        public DateTime DCOURIERDATE { get; set; }
     }
 }

@@ -9,5 +9,9 @@ namespace Model
     {
         [DataMember]
         public string CCOURIERCODE { get; set; }
+    
+
+        [DataMember]
+        public string CCOURIERNAME { get; set; }
     }
 }

@@ -11,6 +11,6 @@ namespace Model
         public string cClientcode { get; set; }
 
         [DataMember]
-        public string dTransactiondate { get; set; }
+        public DateTime dTransactiondate { get; set; }
     }
 }

@@ -14,7 +14,7 @@ namespace Model
         public string DEBITCREDIT { get; set; }
 
         [DataMember]
-        public string OPENING { get; set; }
+        public double OPENING { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }

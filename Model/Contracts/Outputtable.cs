@@ -8,7 +8,7 @@ namespace Model
     public class Outputtable
     {
         [DataMember]
-        public string lodosfile { get; set; }
+        public clsZipFile lodosfile { get; set; }
 
         [DataMember]
         public string lcFilename { get; set; }

@@ -62,6 +62,10 @@ namespace Model
         [EnumMember]
         View,
         [EnumMember]
-        Waiting
+        Waiting,
+        [EnumMember]
+        LOAD,
+        [EnumMember]
+        LOADED
     }
 }

@@ -4,8 +4,8 @@ using System.Runtime.Serialization;
 
 namespace Model
 {
-    [DataContract]
-    public class ReportOutputTypeList
+    [CollectionDataContract]
+    public class ReportOutputTypeList : List<ReoprtOutputType>
     {
     }
 }

@@ -12,5 +12,9 @@ namespace Model
 
         [DataMember]
         public string CSCRIPCODE { get; set; }
+    
+
+        [DataMember]
+        public string SCRIPNAME { get; set; }
     }
 }

@@ -8,6 +8,6 @@ namespace Model
     public class SebiMTFSC
     {
         [DataMember]
-        public string NNETVALUE { get; set; }
+        public double NNETVALUE { get; set; }
     }
 }

@@ -134,7 +134,7 @@ namespace Model
         public string ictelephone3 { get; set; }
 
         [DataMember]
-        public string inaccounttype { get; set; }
+        public int inaccounttype { get; set; }
 
         [DataMember]
         public double inpincode { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class SubProductMasterSC
     {
         [DataMember]
-        public string NROWNUMBER { get; set; }
+        public int NROWNUMBER { get; set; }
 
         [DataMember]
         public int NPRODUCTCODE { get; set; }

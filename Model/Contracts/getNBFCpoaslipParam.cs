@@ -20,19 +20,19 @@ namespace Model
         public string icuact { get; set; }
 
         [DataMember]
-        public string inbooknumber { get; set; }
+        public long inbooknumber { get; set; }
 
         [DataMember]
-        public string inendchqnumber { get; set; }
+        public long inendchqnumber { get; set; }
 
         [DataMember]
-        public string inentriesallowed { get; set; }
+        public long inentriesallowed { get; set; }
 
         [DataMember]
         public string infinancialyear { get; set; }
 
         [DataMember]
-        public string instartchqnumber { get; set; }
+        public long instartchqnumber { get; set; }
 
         [DataMember]
         public long intotalpages { get; set; }

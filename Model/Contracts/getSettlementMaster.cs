@@ -89,7 +89,7 @@ namespace Model
         public DateTime PAYOUT_DATE_F { get; set; }
 
         [DataMember]
-        public DateTime? SELECTCLDATE { get; set; }
+        public DateTime SELECTCLDATE { get; set; }
 
         [DataMember]
         public DateTime? SELECTOPDATE { get; set; }

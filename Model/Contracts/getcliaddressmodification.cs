@@ -14,7 +14,7 @@ namespace Model
         public string COUNTRYLOOKUP { get; set; }
 
         [DataMember]
-        public string LNSAMEPASPER { get; set; }
+        public int LNSAMEPASPER { get; set; }
 
         [DataMember]
         public string CITY { get; set; }

@@ -8,13 +8,13 @@ namespace Model
     public class modCMSBank
     {
         [DataMember]
-        public string DIDEARECOMMENDDATE { get; set; }
+        public DateTime DIDEARECOMMENDDATE { get; set; }
 
         [DataMember]
         public string CSCRIPCODE { get; set; }
 
         [DataMember]
-        public string DIDEAVALIDUPTODATE { get; set; }
+        public DateTime DIDEAVALIDUPTODATE { get; set; }
 
         [DataMember]
         public string CBUYSELL { get; set; }
@@ -50,7 +50,7 @@ namespace Model
         public string cClientcode { get; set; }
 
         [DataMember]
-        public string dPlanStart { get; set; }
+        public DateTime dPlanStart { get; set; }
 
         [DataMember]
         public string CCALLTYPE { get; set; }
@@ -74,10 +74,10 @@ namespace Model
         public string cServiceState { get; set; }
 
         [DataMember]
-        public string dExpiry { get; set; }
+        public DateTime dExpiry { get; set; }
 
         [DataMember]
-        public string dPlanEnd { get; set; }
+        public DateTime dPlanEnd { get; set; }
 
         [DataMember]
         public double nUpfrontBrok { get; set; }

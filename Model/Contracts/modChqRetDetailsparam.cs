@@ -16,10 +16,10 @@ namespace Model
             set { SetValue(ref m_FromDate, value, "FromDate"); }
         }
 
-        private DateTime m_ToDate;
+        private DateTime? m_ToDate;
 
         [DataMember]
-        public DateTime ToDate
+        public DateTime? ToDate
         {
             get { return m_ToDate; }
             set { SetValue(ref m_ToDate, value, "ToDate"); }

@@ -115,10 +115,10 @@ namespace Model
             set { SetValue(ref m_DisableCtrl, value, "DisableCtrl"); }
         }
 
-        private DateTime m_Enddt;
+        private DateTime? m_Enddt;
 
         [DataMember]
-        public DateTime Enddt
+        public DateTime? Enddt
         {
             get { return m_Enddt; }
             set { SetValue(ref m_Enddt, value, "Enddt"); }
@@ -133,10 +133,10 @@ namespace Model
             set { SetValue(ref m_Marketdt, value, "Marketdt"); }
         }
 
-        private DateTime m_Startdt;
+        private DateTime? m_Startdt;
 
         [DataMember]
-        public DateTime Startdt
+        public DateTime? Startdt
         {
             get { return m_Startdt; }
             set { SetValue(ref m_Startdt, value, "Startdt"); }

@@ -8,7 +8,7 @@ namespace Model
     public class tblld
     {
         [DataMember]
-        public int NINT16 { get; set; }
+        public short NINT16 { get; set; }
 
         [DataMember]
         public string Str1 { get; set; }

@@ -910,15 +910,15 @@ namespace AppControls
         /// those methods check IsEnabled. Asking for a type that is not on the page shows a message
         /// instead of throwing.
         /// </summary>
-        public void EnableButton(ButtonType buttonType, bool action)
+        public void EnableButton(ButtonType buttonType, bool IsEnabled)
         {
             if (ButtonHostType != null)
             {
                 var btn = GetButton(buttonType);
                 if (btn != null)
                 {
-                    btn.Opacity = action == false ? 0.4 : 1;
-                    btn.IsEnabled = action;
+                    btn.Opacity = IsEnabled == false ? 0.4 : 1;
+                    btn.IsEnabled = IsEnabled;
                 }
                 else
                 {

@@ -69,6 +69,12 @@ namespace AppControls
         /// <summary>
         /// Singlton instance od the Actions like Floating Reports Associted.
         /// </summary>
+        /// <summary>
+        /// The shortcut rows a screen shows in its shortcut-key panel (screens that set base.lstShortcutInfo;
+        /// most declare their own list).
+        /// </summary>
+        protected List<tbllds> lstShortcutInfo = null;
+
         public ActionControl _CurrActionControl = null;
         public ActionControl CurrActionControl
         {

@@ -23,7 +23,7 @@ namespace AppControls
             // results the screens test for that this window never gives
             Action0, BTN1, Btn1, Confirm, Continue, Custom, Download, Help, Left, MSG_FOLDER, None,
             OKandOpen, OkFocus, OpenFile, OpenFolder, Open_File, PositiveResult, RetBtn4, Right, Save,
-            Success, TabEmail, UnZip, Yes1, YesAll, btnOpenFolder, btnSave, btnStartFile,
+            Success, TabEmail, UnZip, Yes1, YesAll, btnOpenFolder, btnSave, btnStartFile, All,
             // the screens' spellings of the results above
             BtnYes = Yes, MSG_YES = Yes, NO = No, NoBtn = No, OK = Ok, OKButton = Ok, YES = Yes,
             _Ok = Ok, btnOK = Ok, btnYes = Yes, mrYes = Yes, ok = Ok, yes = Yes

@@ -151,7 +151,40 @@ namespace AppControls
             [Obfuscation(Exclude = true, ApplyToMembers = true)]
             ClientDetails,
             [Obfuscation(Exclude = true, ApplyToMembers = true)]
-            CustodianCompanyList
+            CustodianCompanyList,
+            // templates the screens name that have no layout here (their templates are not in the source)
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            Blank,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            Expanded,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            GlobalScripRate,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            ScripMaster,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            StockExchange,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            SE_getClientlist,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            getScriplisttable,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            ScripsCodes,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            ScripsName,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            lookupscriptname,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            GENDED,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            BillLedSelection,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            EXCHGRPVal,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            DpCode,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            PledgeDpCode,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            ScripNameTemplate
         }
 
         private TemplateList _ShowTemplate;

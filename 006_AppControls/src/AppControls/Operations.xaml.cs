@@ -54,6 +54,9 @@ namespace AppControls
 		public Func<bool> ScheduledJobFunc = null;
 		public Func<bool> SettingsFunc = null;
 		public Func<bool> LinkFunc = null;
+		// Set by screens that offer a sample file (003 BenToClient, PoaMarginPledgeRequest); run for
+		// ButtonType.SampleFile as ActionControl runs its own.
+		public Func<bool> SampleFileFunc = null;
 
 		private bool _ButtonCollectionModified = false;
 		public Control control = null;
@@ -1747,6 +1750,13 @@ namespace AppControls
 						Boolean status = LinkFunc();
 					}
 					else MessageBox.Show("Link - Function Missing");
+					break;
+
+				case ButtonType.SampleFile:
+					SetTrackBarValue(ButtonType.Cancel);
+					CurrFormState = FormStates.IsIdeal;
+					if (SampleFileFunc != null) SampleFileFunc();
+					else MessageBox.Show("Sample File - Function Missing");
 					break;
 
 			}

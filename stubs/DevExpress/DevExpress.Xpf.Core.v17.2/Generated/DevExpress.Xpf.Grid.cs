@@ -536,7 +536,7 @@ namespace DevExpress.Xpf.Grid
     {
     }
 
-    public partial class GridMenuItemCollection : System.Collections.ObjectModel.ObservableCollection<object>
+    public partial class GridMenuItemCollection : System.Collections.ObjectModel.ObservableCollection<DevExpress.Xpf.Bars.BarItem>
     {
     }
 

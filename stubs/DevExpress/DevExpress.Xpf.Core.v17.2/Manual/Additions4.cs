@@ -17,3 +17,26 @@ namespace DevExpress.Xpf.RichEdit
         public void FocusKeyCodeTextBox() { }
     }
 }
+
+namespace DevExpress.Xpf.Editors
+{
+    public partial class LookUpEditBase
+    {
+        public System.Windows.Controls.ItemsPanelTemplate ItemsPanel { get; set; }
+    }
+
+    public partial class PopupBaseEdit
+    {
+        public System.Windows.Controls.ControlTemplate PopupContentTemplate { get; set; }
+        public System.Windows.Controls.ControlTemplate PopupContentContainerTemplate { get; set; }
+    }
+}
+
+namespace DevExpress.Xpf.Core
+{
+    public partial class DXTabControl
+    {
+        /// <summary>The tab holding the given item (null here: the stand-in holds no tabs).</summary>
+        public DXTabItem GetTabItem(object item) { return default(DXTabItem); }
+    }
+}
