@@ -50,6 +50,8 @@ namespace FenraTo
         /// </summary>
         public Boolean? ShowDialog()
         {
+            // Multiselect may be set after the constructor copied it, so it is passed on here.
+            _OpenFileDialog.Multiselect = Multiselect;
             return _OpenFileDialog.ShowDialog();
         }
 
@@ -59,6 +61,15 @@ namespace FenraTo
         public Stream OpenFile()
         {
             return _OpenFileDialog.OpenFile();
+        }
+
+        /// <summary>
+        /// Opens every selected file for reading, in the order the inner dialog gives them
+        /// (callers' use, with Multiselect set).
+        /// </summary>
+        public Stream[] OpenFiles()
+        {
+            return _OpenFileDialog.OpenFiles();
         }
 
         /// <summary>

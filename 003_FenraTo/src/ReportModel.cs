@@ -29,10 +29,10 @@ namespace FenraTo
         public bool ShowProgressbar = true;
         MainPage ProgressBar = new MainPage();
         /// <summary>
-        /// Previews a report built in the program; showTruck has no effect here and no progress
-        /// window is used.
+        /// Previews a report built in the program; showTruck and IsShare (which some screens pass)
+        /// have no effect here and no progress window is used.
         /// </summary>
-        public ReportModel(DevExpress.XtraReports.IReport mIReport, AppControls.BaseControl objbase, object vHeader = null,bool showTruck=true)
+        public ReportModel(DevExpress.XtraReports.IReport mIReport, AppControls.BaseControl objbase, object vHeader = null,bool showTruck=true, bool IsShare=false)
         {
             
             InitializeComponent();

@@ -259,19 +259,19 @@ namespace Model
             set { SetValue(ref m_nCorrelate, value, "nCorrelate"); }
         }
 
-        private string m_nMarkdebitqty;
+        private int m_nMarkdebitqty;
 
         [DataMember]
-        public string nMarkdebitqty
+        public int nMarkdebitqty
         {
             get { return m_nMarkdebitqty; }
             set { SetValue(ref m_nMarkdebitqty, value, "nMarkdebitqty"); }
         }
 
-        private string m_nSelectedseries;
+        private int m_nSelectedseries;
 
         [DataMember]
-        public string nSelectedseries
+        public int nSelectedseries
         {
             get { return m_nSelectedseries; }
             set { SetValue(ref m_nSelectedseries, value, "nSelectedseries"); }

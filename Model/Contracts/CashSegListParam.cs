@@ -86,7 +86,7 @@ namespace Model
         public int tnIgnoreExtra { get; set; }
 
         [DataMember]
-        public string tnIgnoreexchange { get; set; }
+        public int tnIgnoreexchange { get; set; }
 
         [DataMember]
         public string tcBackend { get; set; }

@@ -140,7 +140,7 @@ namespace Model
         public int tnCashcomcombined { get; set; }
 
         [DataMember]
-        public string tnClearingHoliday { get; set; }
+        public int tnClearingHoliday { get; set; }
 
         [DataMember]
         public int tnDealerexchangeselection { get; set; }
@@ -149,7 +149,7 @@ namespace Model
         public int tnExcludeSuspendedscrip { get; set; }
 
         [DataMember]
-        public string tnIgnoreTodayBuy { get; set; }
+        public int tnIgnoreTodayBuy { get; set; }
 
         [DataMember]
         public int tnIgnorecusaaccount { get; set; }
@@ -185,7 +185,7 @@ namespace Model
         public int tnResetansflag { get; set; }
 
         [DataMember]
-        public string tnTplus1Basis { get; set; }
+        public int tnTplus1Basis { get; set; }
 
         [DataMember]
         public int tnTransfermodeclearance { get; set; }

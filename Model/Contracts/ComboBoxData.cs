@@ -30,5 +30,9 @@ namespace Model
 
         [DataMember]
         public string ValueMember { get; set; }
+    
+
+        [DataMember]
+        public string VCODE { get; set; }
     }
 }

@@ -111,5 +111,9 @@ namespace Model
 
         [DataMember]
         public int tnFinanceDematDos { get; set; }
+    
+
+        [DataMember]
+        public bool IsDashBoad { get; set; }
     }
 }

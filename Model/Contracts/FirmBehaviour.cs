@@ -29,7 +29,7 @@ namespace Model
         public int nCclposting { get; set; }
 
         [DataMember]
-        public string nGlobalproductcharge { get; set; }
+        public int nGlobalproductcharge { get; set; }
 
         [DataMember]
         public int nRunTurnbrokonrefresh { get; set; }

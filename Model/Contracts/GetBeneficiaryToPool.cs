@@ -92,7 +92,7 @@ namespace Model
         public string CITY { get; set; }
 
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
         public int EndSlipNumber { get; set; }

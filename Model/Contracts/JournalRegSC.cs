@@ -11,7 +11,7 @@ namespace Model
         public string JVNUMBER { get; set; }
 
         [DataMember]
-        public string IsImage { get; set; }
+        public bool IsImage { get; set; }
 
         [DataMember]
         public string VALLAN { get; set; }

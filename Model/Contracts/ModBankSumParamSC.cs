@@ -50,10 +50,10 @@ namespace Model
         public DateTime tdBentopoolenddate { get; set; }
 
         [DataMember]
-        public string tdFinancialupto { get; set; }
+        public DateTime tdFinancialupto { get; set; }
 
         [DataMember]
-        public string tdTransaction { get; set; }
+        public DateTime tdTransaction { get; set; }
 
         [DataMember]
         public int tnInExAsVal { get; set; }

@@ -475,10 +475,10 @@ namespace Model
             set { SetValue(ref m_tnAdjustrefund, value, "tnAdjustrefund"); }
         }
 
-        private string m_tnClientAngleselection;
+        private int m_tnClientAngleselection;
 
         [DataMember]
-        public string tnClientAngleselection
+        public int tnClientAngleselection
         {
             get { return m_tnClientAngleselection; }
             set { SetValue(ref m_tnClientAngleselection, value, "tnClientAngleselection"); }

@@ -14,10 +14,10 @@ namespace Model
         public string CCLIENTBOID { get; set; }
 
         [DataMember]
-        public decimal NCREDITAMOUNT { get; set; }
+        public double NCREDITAMOUNT { get; set; }
 
         [DataMember]
-        public decimal NDEBITAMOUNT { get; set; }
+        public double NDEBITAMOUNT { get; set; }
 
         [DataMember]
         public DateTime BILLDATE { get; set; }
@@ -26,7 +26,7 @@ namespace Model
         public string CVOUCHERNUMBER { get; set; }
 
         [DataMember]
-        public string DCASHBANKDATE { get; set; }
+        public DateTime DCASHBANKDATE { get; set; }
 
         [DataMember]
         public DateTime DENDTRANSACTIONDATE { get; set; }

@@ -11,7 +11,7 @@ namespace Model
         public bool _NSEL { get; set; }
 
         [DataMember]
-        public string DPRINTDATE { get; set; }
+        public DateTime DPRINTDATE { get; set; }
 
         [DataMember]
         public string OOWNCODE { get; set; }

@@ -61,19 +61,19 @@ namespace Model
             set { SetValue(ref m_Includemargin, value, "Includemargin"); }
         }
 
-        private string m_Intenddate;
+        private DateTime m_Intenddate;
 
         [DataMember]
-        public string Intenddate
+        public DateTime Intenddate
         {
             get { return m_Intenddate; }
             set { SetValue(ref m_Intenddate, value, "Intenddate"); }
         }
 
-        private string m_Intstartdate;
+        private DateTime m_Intstartdate;
 
         [DataMember]
-        public string Intstartdate
+        public DateTime Intstartdate
         {
             get { return m_Intstartdate; }
             set { SetValue(ref m_Intstartdate, value, "Intstartdate"); }

@@ -8,9 +8,9 @@ namespace Model
     public class ShareDematIOEntity
     {
         [DataMember]
-        public string NNETFACTORVALUE { get; set; }
+        public double NNETFACTORVALUE { get; set; }
 
         [DataMember]
-        public string NNETMARKETVALUE { get; set; }
+        public double NNETMARKETVALUE { get; set; }
     }
 }

@@ -11,7 +11,7 @@ namespace Model
         public string OptionNamenew { get; set; }
 
         [DataMember]
-        public string StartDate { get; set; }
+        public DateTime StartDate { get; set; }
 
         [DataMember]
         public string Status { get; set; }

@@ -386,7 +386,7 @@ namespace Model
         public string tcCrSaleHairCut { get; set; }
 
         [DataMember]
-        public string tcExchange { get; set; }
+        public List<getExchangemaster> tcExchange { get; set; }
 
         [DataMember]
         public string tcExportDataFor { get; set; }
@@ -446,7 +446,7 @@ namespace Model
         public string tcDocument { get; set; }
 
         [DataMember]
-        public string tcchkentireclients { get; set; }
+        public bool tcchkentireclients { get; set; }
 
         [DataMember]
         public string tctxtSpecialMessage { get; set; }

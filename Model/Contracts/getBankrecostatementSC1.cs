@@ -8,10 +8,10 @@ namespace Model
     public class getBankrecostatementSC1
     {
         [DataMember]
-        public string DBDATE { get; set; }
+        public DateTime? DBDATE { get; set; }
 
         [DataMember]
-        public string VOUAMT { get; set; }
+        public double VOUAMT { get; set; }
 
         [DataMember]
         public string CBDATE { get; set; }

@@ -8,6 +8,6 @@ namespace Model
     public class getBankrecostatementSC3
     {
         [DataMember]
-        public string FINCLOSE { get; set; }
+        public double FINCLOSE { get; set; }
     }
 }

@@ -8,7 +8,7 @@ namespace Model
     public class getBankrecostatementSC4
     {
         [DataMember]
-        public string NDEBITAMOUNT { get; set; }
+        public double NDEBITAMOUNT { get; set; }
 
         [DataMember]
         public string TRANDATE { get; set; }

@@ -8,7 +8,7 @@ namespace Model
     public class getBankrecostatementSC5
     {
         [DataMember]
-        public string NCREDITAMOUNT { get; set; }
+        public double NCREDITAMOUNT { get; set; }
 
         [DataMember]
         public string TRANDATE { get; set; }

@@ -8,10 +8,10 @@ namespace Model
     public class getClientBillZoom
     {
         [DataMember]
-        public string NCRTRANNO { get; set; }
+        public int NCRTRANNO { get; set; }
 
         [DataMember]
-        public string NDRTRANNO { get; set; }
+        public int NDRTRANNO { get; set; }
 
         [DataMember]
         public string CEXCHCODE { get; set; }

@@ -171,5 +171,9 @@ namespace Model
 
         [DataMember]
         public string CCLNTSHTNAME { get; set; }
+    
+
+        [DataMember]
+        public int CurrRecord { get; set; }
     }
 }

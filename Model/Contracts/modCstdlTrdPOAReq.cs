@@ -17,7 +17,7 @@ namespace Model
         public double nLedgerBalance { get; set; }
 
         [DataMember]
-        public double? nBidRate { get; set; }
+        public double nBidRate { get; set; }
 
         [DataMember]
         public string cCategory { get; set; }

@@ -14,7 +14,7 @@ namespace Model
         public string cDPNumber { get; set; }
 
         [DataMember]
-        public string nFirmNumber { get; set; }
+        public int nFirmNumber { get; set; }
 
         [DataMember]
         public string cFinancialYear { get; set; }

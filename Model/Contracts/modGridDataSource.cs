@@ -11,7 +11,7 @@ namespace Model
         public string CSTRING_25 { get; set; }
 
         [DataMember]
-        public string DDATE_0 { get; set; }
+        public DateTime DDATE_0 { get; set; }
 
         [DataMember]
         public string CSTRING_0 { get; set; }

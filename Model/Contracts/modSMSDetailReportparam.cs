@@ -16,10 +16,10 @@ namespace Model
             set { SetValue(ref m_nEntireBranch, value, "nEntireBranch"); }
         }
 
-        private string m_CountMSgCode;
+        private List<string> m_CountMSgCode;
 
         [DataMember]
-        public string CountMSgCode
+        public List<string> CountMSgCode
         {
             get { return m_CountMSgCode; }
             set { SetValue(ref m_CountMSgCode, value, "CountMSgCode"); }

@@ -910,7 +910,7 @@ namespace AppControls
         /// those methods check IsEnabled. Asking for a type that is not on the page shows a message
         /// instead of throwing.
         /// </summary>
-        public void EnableButton(ButtonType buttonType, bool IsEnabled)
+        public void EnableButton(ButtonType buttonType, bool IsEnabled = true)
         {
             if (ButtonHostType != null)
             {

@@ -184,7 +184,9 @@ namespace AppControls
             [Obfuscation(Exclude = true, ApplyToMembers = true)]
             PledgeDpCode,
             [Obfuscation(Exclude = true, ApplyToMembers = true)]
-            ScripNameTemplate
+            ScripNameTemplate,
+            [Obfuscation(Exclude = true, ApplyToMembers = true)]
+            AllGrid
         }
 
         private TemplateList _ShowTemplate;

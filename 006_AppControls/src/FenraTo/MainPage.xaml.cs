@@ -70,6 +70,15 @@ namespace FenraTo
             }
         }
 
+        /// <summary>
+        /// The report server's progress of the document being made (ProgressValue of the preview
+        /// model); the tanker moves as ReportModel moves it, by the part still to go.
+        /// </summary>
+        public int CreateDocumentProgress
+        {
+            set { ProgressPercentage = Maximum - value; }
+        }
+
         public bool IsLoading
         {
             get { return _isloading; }

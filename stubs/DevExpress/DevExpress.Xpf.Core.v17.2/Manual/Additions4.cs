@@ -40,3 +40,17 @@ namespace DevExpress.Xpf.Core
         public DXTabItem GetTabItem(object item) { return default(DXTabItem); }
     }
 }
+
+namespace DevExpress.Xpf.Printing
+{
+    /// <summary>The progress of the document a report service preview makes.</summary>
+    public class DocumentProgressState
+    {
+        public int ProgressValue { get; set; }
+    }
+
+    public partial class ReportServicePreviewModel
+    {
+        public DocumentProgressState DocumentProgress { get; } = new DocumentProgressState();
+    }
+}
