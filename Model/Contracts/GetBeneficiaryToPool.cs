@@ -71,7 +71,7 @@ namespace Model
         public int NSTKPICKUP { get; set; }
 
         [DataMember]
-        public string StartSlipNumber { get; set; }
+        public int StartSlipNumber { get; set; }
 
         [DataMember]
         public string cTransferReason { get; set; }
@@ -92,10 +92,10 @@ namespace Model
         public string CITY { get; set; }
 
         [DataMember]
-        public string DisableCtrl { get; set; }
+        public bool DisableCtrl { get; set; }
 
         [DataMember]
-        public string EndSlipNumber { get; set; }
+        public int EndSlipNumber { get; set; }
 
         [DataMember]
         public int MaxEntries { get; set; }
