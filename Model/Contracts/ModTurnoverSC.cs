@@ -457,10 +457,10 @@ namespace Model
             set { SetValue(ref m_tcZonefilter, value, "tcZonefilter"); }
         }
 
-        private string m_tdTransactiondate;
+        private DateTime m_tdTransactiondate;
 
         [DataMember]
-        public string tdTransactiondate
+        public DateTime tdTransactiondate
         {
             get { return m_tdTransactiondate; }
             set { SetValue(ref m_tdTransactiondate, value, "tdTransactiondate"); }

@@ -116,7 +116,7 @@ namespace Model
         public string Content { get; set; }
 
         [DataMember]
-        public string DtDate { get; set; }
+        public DateTime DtDate { get; set; }
 
         [DataMember]
         public string EmailSubject { get; set; }
