@@ -152,13 +152,13 @@ namespace Model
         public string SendMailLoginID { get; set; }
 
         [DataMember]
-        public string TransDate { get; set; }
+        public DateTime TransDate { get; set; }
 
         [DataMember]
-        public string TransFrom { get; set; }
+        public DateTime TransFrom { get; set; }
 
         [DataMember]
-        public string TransTo { get; set; }
+        public DateTime TransTo { get; set; }
 
         [DataMember]
         public string UserName { get; set; }

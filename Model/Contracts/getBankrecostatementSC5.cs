@@ -11,7 +11,7 @@ namespace Model
         public double NCREDITAMOUNT { get; set; }
 
         [DataMember]
-        public string TRANDATE { get; set; }
+        public DateTime? TRANDATE { get; set; }
 
         [DataMember]
         public string CCHEQUENO { get; set; }
