@@ -8,10 +8,10 @@ namespace Model
     public class getBankrecostatementSC4
     {
         [DataMember]
-        public string NDEBITAMOUNT { get; set; }
+        public double NDEBITAMOUNT { get; set; }
 
         [DataMember]
-        public string TRANDATE { get; set; }
+        public DateTime? TRANDATE { get; set; }
 
         [DataMember]
         public string CCHEQUENO { get; set; }

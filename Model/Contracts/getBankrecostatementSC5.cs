@@ -8,10 +8,10 @@ namespace Model
     public class getBankrecostatementSC5
     {
         [DataMember]
-        public string NCREDITAMOUNT { get; set; }
+        public double NCREDITAMOUNT { get; set; }
 
         [DataMember]
-        public string TRANDATE { get; set; }
+        public DateTime? TRANDATE { get; set; }
 
         [DataMember]
         public string CCHEQUENO { get; set; }
