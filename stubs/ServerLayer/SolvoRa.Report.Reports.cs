@@ -127,3 +127,11 @@ namespace SolvoRa.Report.Report.QueryData.FinancialDetails
         public BranchwiseExpn() { throw new System.NotSupportedException(BLL.StandIn.Message); }
     }
 }
+
+namespace SolvoRa.Report.Report.DayToDay
+{
+    public class SettleMasterWin : DevExpress.XtraReports.UI.XtraReport
+    {
+        public SettleMasterWin() { throw new System.NotSupportedException(BLL.StandIn.Message); }
+    }
+}
