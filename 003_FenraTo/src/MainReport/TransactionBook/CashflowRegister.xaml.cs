@@ -19,6 +19,7 @@ namespace FenraTo.MainReport.TransactionBook {
     using System.Windows.Media.Animation;
     using DevExpress.Xpf.Charts;
     using DevExpress.XtraReports.UI;
+    using FenraTo.Web.Reports;
 
     public partial class TransactionBook : BaseControl {
         /// <summary>

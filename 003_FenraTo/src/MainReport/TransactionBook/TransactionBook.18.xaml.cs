@@ -174,16 +174,16 @@ namespace FenraTo.MainReport.TransactionBook
         }
 
         /// <summary>
-        /// The upload result is forwarded to pys when a listener is set. Any exception from the
+        /// The upload result is forwarded to UploadedSuccessfully when a listener is set. Any exception from the
         /// listener is logged and not rethrown, so it never reaches the upload control.
         /// </summary>
         private void UploadProgressBar_FileUploadCompleted(object sender, UploadItemEventArgs e)
         {
             try
             {
-                if (pys != null)
+                if (UploadedSuccessfully != null)
                 {
-                    pys(sender, e);
+                    UploadedSuccessfully(sender, e);
                 }
             }
             catch (Exception ex)

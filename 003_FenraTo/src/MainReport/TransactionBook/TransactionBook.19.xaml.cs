@@ -12,6 +12,7 @@ using DevExpress.XtraReports.UI;
 using TalteTra;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportDataProxy;
+using FenraTo.Web.Reports;
 using System.Windows.Threading;
 
 namespace FenraTo.MainReport.TransactionBook

@@ -15,6 +15,7 @@ using TalteTra;
 using FenraTo.LDErrorWriter;
 using FenraTo.MasterProxy;
 using FenraTo.ReportDataProxy;
+using FenraTo.Web.Reports;
 using DevExpress.Xpf.Charts;
 using DevExpress.Xpf.PdfViewer;
 using System.ComponentModel;
@@ -607,7 +608,7 @@ namespace FenraTo.MainReport.TransactionBook
                     writer.Close();
                     writer = null;
                     var result = MessageHelper.Show("File Downloaded Successfully ", "Export Completed", MsgBoxBtnType.OkCancel);
-                    if (result == Result.Cancel)
+                    if (result == ErrorWindow.Result.Cancel)
                         DeCompressor.UnZipFileOpen(SaveDialog.FileName);
                 }
             }

@@ -256,7 +256,7 @@ namespace FenraTo.MainReport.TransactionBook
 
             BtnBasic.DataContext = null;
             BtnBasic = null;
-            pys = null;
+            UploadedSuccessfully = null;
             objDialog = null;
             fileDialog = null;
 
@@ -689,7 +689,7 @@ namespace FenraTo.MainReport.TransactionBook
             tblCashTrp1 = null;
             tblCashTrp2 = null;
 
-            txtDouble = txtSale1 = _Option = _SelectedString = FileName = mFileName = tcDp29file = tcScripcode = tcXmlFile = exch = null;
+            txtDouble = txtSale1 = null; _Option = _SelectedString = FileName = mFileName = tcDp29file = tcScripcode = tcXmlFile = exch = null;
 
             // The root's DataContext is cleared before the root itself so inherited bindings
             // across the whole tree are dropped together.

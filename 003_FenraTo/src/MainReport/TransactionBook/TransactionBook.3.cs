@@ -62,7 +62,7 @@ namespace FenraTo.MainReport.TransactionBook
                 {
                     // Pushes any cell still being edited into its bound object, so the rows read
                     // below include that edit.
-                    base.tblTrnBook.CommitEditing();
+                    this.tblTrnBook.CommitEditing();
                     // Clearing the name stops a name left from an earlier save from satisfying the
                     // shared upload check. brGeneralDed2895 keeps it because that branch names its
                     // file through bllBase.getFileName().
@@ -164,7 +164,7 @@ namespace FenraTo.MainReport.TransactionBook
                             // The Retention button is disabled as soon as the payload is built,
                             // before the upload reports success or failure.
                             if (OptionType == "brDematStock829")
-                                base.BtnBasic.EnableButton(ButtonType.Retention, false);
+                                this.BtnBasic.EnableButton(ButtonType.Retention, false);
                         }
                     }
                     else if (OptionType.Equals("brDematStock824"))
@@ -445,7 +445,7 @@ namespace FenraTo.MainReport.TransactionBook
                 if (lObjBO != null && lObjBO.Count > 0)
                 {
                     
-                    base.BtnBasic.EnableButton(ButtonType.Save, true);
+                    this.BtnBasic.EnableButton(ButtonType.Save, true);
                     grdCashTrp1.ItemsSource = lObjBO;
                 }
                 if (lObjZP != null && lObjZP.Count > 0)

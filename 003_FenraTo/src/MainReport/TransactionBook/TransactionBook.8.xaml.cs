@@ -137,7 +137,7 @@ namespace FenraTo.MainReport.TransactionBook
                 chkIncludeBF = chkIgnoreDt.IsChecked == true;
                 IsLoading = true;
                 mClient.getSaudaregisterRefreshCompleted += new EventHandler<FenraTo.MainReportProxy.getSaudaregisterRefreshCompletedEventArgs>(mClient_getSaudaregisterRefresh2888Completed);
-                mClient.getSaudaregisterRefreshAsync(lstOption, strCliCode, strScriCode, dtTransaction.DateTime, "2892", StatementType, dtTransaction.DateTime, dtToTransaction.DateTime, chkIncludeBF, radioOption, chkLas, chkNri, chkSebi);
+                mClient.getSaudaregisterRefreshAsync(lstOption, strCliCode, strScriCode, dtTransaction.DateTime, "2892", StatementType, dtTransaction.DateTime, dtToTransaction.DateTime, chkIncludeBF, radioOption, chkLas, chkNri, chkSebi, null);
             }
             else if (OptionType == "brclistats2894")
             {
@@ -152,7 +152,7 @@ namespace FenraTo.MainReport.TransactionBook
                 chkIncludeBF = chkPP.IsChecked == true;
                 IsLoading = true;
                 mClient.getSaudaregisterRefreshCompleted += new EventHandler<FenraTo.MainReportProxy.getSaudaregisterRefreshCompletedEventArgs>(mClient_getSaudaregisterRefresh2888Completed);
-                mClient.getSaudaregisterRefreshAsync(lstOption, strfirNumbers, strCliCode, dtTransaction.DateTime, "2894", StatementType, dtTransaction.DateTime, dtToTransaction.DateTime, chkIncludeBF, radioOption, chkLas, chkNri, chkSebi);
+                mClient.getSaudaregisterRefreshAsync(lstOption, strfirNumbers, strCliCode, dtTransaction.DateTime, "2894", StatementType, dtTransaction.DateTime, dtToTransaction.DateTime, chkIncludeBF, radioOption, chkLas, chkNri, chkSebi, null);
             }
             else if (OptionType == "brGeneralDed2895")
             {
@@ -175,7 +175,7 @@ namespace FenraTo.MainReport.TransactionBook
                 // The first selection sends 1, and any other index sends 2.
                 if (cboSelection.SelectedIndex == 0) radioOption = 1; else  radioOption = 2;  
                 mClient.getSaudaregisterRefreshCompleted += new EventHandler<FenraTo.MainReportProxy.getSaudaregisterRefreshCompletedEventArgs>(mClient_getSaudaregisterRefresh2888Completed);
-                mClient.getSaudaregisterRefreshAsync(lstOption, strCliCode, strScriCode, dtEntrydate.DateTime, "2895", StatementType , dtTransaction.DateTime, dtToTransaction.DateTime, chkIncludeBF, radioOption, chkLas, chkNri, chkSebi);
+                mClient.getSaudaregisterRefreshAsync(lstOption, strCliCode, strScriCode, dtEntrydate.DateTime, "2895", StatementType , dtTransaction.DateTime, dtToTransaction.DateTime, chkIncludeBF, radioOption, chkLas, chkNri, chkSebi, null);
             }
             else if (OptionType == "brMarginPled2888")
             {
@@ -194,7 +194,7 @@ namespace FenraTo.MainReport.TransactionBook
                
                 IsLoading = true;
                 mClient.getSaudaregisterRefreshCompleted += new EventHandler<FenraTo.MainReportProxy.getSaudaregisterRefreshCompletedEventArgs>(mClient_getSaudaregisterRefresh2888Completed);
-                mClient.getSaudaregisterRefreshAsync(lstOption, strCliCode, strScriCode, dtTransaction.DateTime, "2888", StatementType, dtTransaction.DateTime, dtToTransaction.DateTime, chkIncludeBF, radioOption, chkLas, chkNri, chkSebi);
+                mClient.getSaudaregisterRefreshAsync(lstOption, strCliCode, strScriCode, dtTransaction.DateTime, "2888", StatementType, dtTransaction.DateTime, dtToTransaction.DateTime, chkIncludeBF, radioOption, chkLas, chkNri, chkSebi, null);
             }
             else if (OptionType == "brSEBIInspec2871")
             {
@@ -347,7 +347,7 @@ namespace FenraTo.MainReport.TransactionBook
                 mClient.getSaudaregisterRefreshCompleted += new EventHandler<FenraTo.MainReportProxy.getSaudaregisterRefreshCompletedEventArgs>(mClient_getSaudaregisterRefreshCompleted);
                 // This report is served under code 583 with option 3 and the dtStart to dtEnd
                 // range.
-                mClient.getSaudaregisterRefreshAsync(lstOption, string.Empty, string.Empty, dtTransaction.DateTime, "583", tnZeroBrokerage, dtStart.DateTime, dtEnd.DateTime, false, radioOption, chkLas, chkNri, chkSebi);
+                mClient.getSaudaregisterRefreshAsync(lstOption, string.Empty, string.Empty, dtTransaction.DateTime, "583", tnZeroBrokerage, dtStart.DateTime, dtEnd.DateTime, false, radioOption, chkLas, chkNri, chkSebi, null);
                 IsLoading = true;
             }
             else if (OptionType.Equals("brCorporateB2678"))
@@ -409,7 +409,7 @@ namespace FenraTo.MainReport.TransactionBook
                 {
                     radioOption = 0;
                     mClient.getSaudaregisterRefreshCompleted += new EventHandler<FenraTo.MainReportProxy.getSaudaregisterRefreshCompletedEventArgs>(mClient_getSaudaregisterRefreshCompleted);
-                    mClient.getSaudaregisterRefreshAsync(1, PrepareExchangeOption("Sauda"), PrepareExchangeOption("Fosauda"), dtTransaction.DateTime, "344", tnZeroBrokerage, dtStart.DateTime, dtEnd.DateTime, false, radioOption, chkLas, chkNri, chkSebi);
+                    mClient.getSaudaregisterRefreshAsync(1, PrepareExchangeOption("Sauda"), PrepareExchangeOption("Fosauda"), dtTransaction.DateTime, "344", tnZeroBrokerage, dtStart.DateTime, dtEnd.DateTime, false, radioOption, chkLas, chkNri, chkSebi, null);
                     // The brokerage view shows results in four grids, so all of them are emptied
                     // and the main grid shows its loading panel.
                     MultiGridBrokForm.grdTrnBokerage.ItemsSource = null; MultiGridBrokForm.grdTrnBokMultiClient.ItemsSource = null; MultiGridBrokForm.grdTrnBokMultiSecurity.ItemsSource = null; MultiGridBrokForm.grdTrnBokMultiTerminal.ItemsSource = null;
@@ -423,7 +423,7 @@ namespace FenraTo.MainReport.TransactionBook
                     _CashString = PrepareExchangeOption("Sauda");
                     _FoString = PrepareExchangeOption("Fosauda");
                     mClient.getSaudaregisterRefreshCompleted += new EventHandler<FenraTo.MainReportProxy.getSaudaregisterRefreshCompletedEventArgs>(mClient_getSaudaregisterRefreshCompleted);
-                    mClient.getSaudaregisterRefreshAsync(1, _CashString, _FoString, dtTransaction.DateTime, "485", tnZeroBrokerage, dtStart.DateTime, dtEnd.DateTime, false, radioOption, chkLas, chkNri, chkSebi);
+                    mClient.getSaudaregisterRefreshAsync(1, _CashString, _FoString, dtTransaction.DateTime, "485", tnZeroBrokerage, dtStart.DateTime, dtEnd.DateTime, false, radioOption, chkLas, chkNri, chkSebi, null);
                     IsLoading = true;
                 }
                 if (OptionType == "brMarginPled2937")
@@ -462,7 +462,7 @@ namespace FenraTo.MainReport.TransactionBook
                 {
                     radioOption = 0;
                     mClient.getSaudaregisterRefreshCompleted += new EventHandler<FenraTo.MainReportProxy.getSaudaregisterRefreshCompletedEventArgs>(mClient_getSaudaregisterRefreshCompleted);
-                    mClient.getSaudaregisterRefreshAsync(0, string.Empty, string.Empty, dtTransaction.DateTime, "2952", tnZeroBrokerage, dtStart.DateTime, dtEnd.DateTime, false, radioOption, chkLas, chkNri, chkSebi);
+                    mClient.getSaudaregisterRefreshAsync(0, string.Empty, string.Empty, dtTransaction.DateTime, "2952", tnZeroBrokerage, dtStart.DateTime, dtEnd.DateTime, false, radioOption, chkLas, chkNri, chkSebi, null);
 
                     IsLoading = true;
                 }
@@ -506,7 +506,7 @@ namespace FenraTo.MainReport.TransactionBook
                     mClient.getSaudaregisterRefreshCompleted += new EventHandler<FenraTo.MainReportProxy.getSaudaregisterRefreshCompletedEventArgs>(mClient_getSaudaregisterRefreshCompleted);
                     // Unlike the other sauda calls, the selection (1 client-wise, 2 scrip-wise)
                     // goes first and lstOption 0 goes in the radio slot.
-                    mClient.getSaudaregisterRefreshAsync(radioOption, PrepareExchangeOption("Sauda"), PrepareExchangeOption("Fosauda"), dtTransaction.DateTime, "583", tnZeroBrokerage, dtStart.DateTime, dtEnd.DateTime, false, lstOption, chkLas, chkNri, chkSebi);
+                    mClient.getSaudaregisterRefreshAsync(radioOption, PrepareExchangeOption("Sauda"), PrepareExchangeOption("Fosauda"), dtTransaction.DateTime, "583", tnZeroBrokerage, dtStart.DateTime, dtEnd.DateTime, false, lstOption, chkLas, chkNri, chkSebi, null);
                     IsLoading = true;
                 }
                 // The "~" form of this option is handled the same way.
@@ -635,7 +635,7 @@ namespace FenraTo.MainReport.TransactionBook
                 if (cboSegment.Text == "Cash") lstOption = 1; else if (cboSegment.Text == "Derivative") lstOption = 2;
                 IsLoading = true;
                 mClient.getSaudaregisterRefreshCompleted += new EventHandler<FenraTo.MainReportProxy.getSaudaregisterRefreshCompletedEventArgs>(mClient_getSaudaregisterRefreshCompleted);
-                mClient.getSaudaregisterRefreshAsync(lstOption, "", "", dtTransaction.DateTime, "2788", tnZeroBrokerage, dtTransaction.DateTime, dtEntrydate.DateTime, false, radioOption, chkLas, chkNri, chkSebi);
+                mClient.getSaudaregisterRefreshAsync(lstOption, "", "", dtTransaction.DateTime, "2788", tnZeroBrokerage, dtTransaction.DateTime, dtEntrydate.DateTime, false, radioOption, chkLas, chkNri, chkSebi, null);
             }
             else
             {
