@@ -3,6 +3,9 @@ namespace FenraTo.MasterProxy {
     public partial class MasterServiceClient : System.ServiceModel.ClientBase<MasterService>, MasterService {
 
         private sealed partial class ddd {
+            public MasterServiceClient appd;
+            public string lcBankcode;
+            public object userState;
             /// <summary>
             /// Runs on a worker thread. In two-tier mode the local business logic is called
             /// directly; otherwise the remote service is called. Either way the outcome is handed
@@ -950,6 +953,19 @@ namespace FenraTo.MasterProxy {
                 }
                 // Queues apsm on the UI thread, the same way the other calls queue RaiseCompleted.
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(completion.apsm), new object[0]);
+            }
+        
+            // The completion holder Run fills; apsm raises ExProcProsClientMastCompleted on the UI thread.
+            internal sealed class deu {
+                public det apsl;
+                public System.Exception _Exception;
+                public string mResult;
+
+                public void apsm() {
+                    if (this.apsl.Client.ExProcProsClientMastCompleted != null) {
+                        this.apsl.Client.ExProcProsClientMastCompleted(this.apsl.Client, new ExProcProsClientMastCompletedEventArgs(new object[] { this.mResult }, this._Exception, false, this.apsl.userState));
+                    }
+                }
             }
         }
     }
