@@ -873,7 +873,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             if (_DayToDayProxy == null)
                 _DayToDayProxy = ServiceFactory.CreateDayToDayClient();
 
-            _DayToDayProxy.getCompanyListCompleted += new EventHandler<getCompanyListCompletedEventArgs>(_DayToDayProxy_getCompanyListCompleted);
+            _DayToDayProxy.getCompanyListCompleted += new EventHandler<FenraTo.DayToDayProxy.getCompanyListCompletedEventArgs>(_DayToDayProxy_getCompanyListCompleted);
             _DayToDayProxy.getCompanyListAsync(1, cCondn, "", dtTransaction.DateTime);
         }
         #region ...DayToDayClass
@@ -1399,7 +1399,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             if (objqwery == null)
                 objqwery = ServiceFactory.CreateQuanevoDataClient();
 
-            objqwery.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(objqwery_GetRolesDetailsCompleted);
+            objqwery.GetRolesDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.GetRolesDetailsCompletedEventArgs>(objqwery_GetRolesDetailsCompleted);
             objqwery.GetRolesDetailsAsync(OptionTyp == "brDematStock2710" ? "CUSTTRADEPOAREQ" : OptionTyp == "brDematStock2752" ? "CUSTTRADENONPOAREQ" : OptionTyp == "brDematStock2726" ? "OFFERFORSALES" : "","","");
         }
         #endregion DayToDayClass
@@ -1495,7 +1495,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             {
                 if (OptionTyp == "brDematStock2726" || OptionTyp == "brDematStock2752")
                 {
-                    GridCellMenuInfo gridMenuInfo = (((DataControlPopupMenu)dgvClientSpanMargin.GridMenu).MenuInfo as GridCellMenuInfo);
+                    GridCellMenuInfo gridMenuInfo = (((DevExpress.Xpf.Grid.DataControlPopupMenu)dgvClientSpanMargin.GridMenu).MenuInfo as GridCellMenuInfo);
                     if (gridMenuInfo != null && (gridMenuInfo.Row != null))
                         dgvClientSpanMargin.FocusedRowHandle = gridMenuInfo.Row.RowHandle.Value;
                     DeleteRow();
@@ -2057,7 +2057,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
         void _DayToDayProxy_getCompanyListCompleted(object sender, FenraTo.DayToDayProxy.getCompanyListCompletedEventArgs e)
         {
             IsLoading = false;
-            _DayToDayProxy.getCompanyListCompleted -= new EventHandler<getCompanyListCompletedEventArgs>(_DayToDayProxy_getCompanyListCompleted);
+            _DayToDayProxy.getCompanyListCompleted -= new EventHandler<FenraTo.DayToDayProxy.getCompanyListCompletedEventArgs>(_DayToDayProxy_getCompanyListCompleted);
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out listClients))
             {
                 leAccCode.ItemsSource = listClients;
@@ -2216,7 +2216,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
 
         void objqwery_GetRolesDetailsCompleted(object sender, FenraTo.QueryDataProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            objqwery.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(objqwery_GetRolesDetailsCompleted);
+            objqwery.GetRolesDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.GetRolesDetailsCompletedEventArgs>(objqwery_GetRolesDetailsCompleted);
 
             if (e.Error != null)
             {
@@ -2292,13 +2292,13 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 objqwery.Abort();
                 objqwery.getClientSpanClientListCompleted -= new EventHandler<getClientSpanClientListCompletedEventArgs>(objqwery_getClientSpanClientListCompleted);
                 objqwery.getClientSpanMarginCompleted -= new EventHandler<getClientSpanMarginCompletedEventArgs>(objqwery_getClientSpanMarginCompleted);
-                objqwery.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(objqwery_GetRolesDetailsCompleted);
+                objqwery.GetRolesDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.GetRolesDetailsCompletedEventArgs>(objqwery_GetRolesDetailsCompleted);
             }
 
             if (_DayToDayProxy != null)
             {
                 _DayToDayProxy.Abort();
-                _DayToDayProxy.getCompanyListCompleted -= new EventHandler<getCompanyListCompletedEventArgs>(_DayToDayProxy_getCompanyListCompleted);
+                _DayToDayProxy.getCompanyListCompleted -= new EventHandler<FenraTo.DayToDayProxy.getCompanyListCompletedEventArgs>(_DayToDayProxy_getCompanyListCompleted);
                 _DayToDayProxy.GetExchangeListCompleted -= new EventHandler<FenraTo.MasterProxy.GetExchangeListCompletedEventArgs>(_DayToDayProxy_GetExchangeListCompleted);
                 _DayToDayProxy.setOfferForSaleRequestCompleted -= new EventHandler<setOfferForSaleRequestCompletedEventArgs>(_DayToDayProxy_setOfferForSaleRequestCompleted);
                 _DayToDayProxy.getCustodialTradesPOARequestCompleted -= new EventHandler<getCustodialTradesPOARequestCompletedEventArgs>(_DayToDayProxy_getCustodialTradesPOARequestCompleted);

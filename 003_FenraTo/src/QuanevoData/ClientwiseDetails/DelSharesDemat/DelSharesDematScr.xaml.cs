@@ -18,6 +18,7 @@ using System.Reflection;
 using FenraTo.LDErrorWriter;
 using FenraTo.AddonProxy;
 using FenraTo.Common;
+using ButtonType = AppControls.ButtonType;
 
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat

@@ -679,7 +679,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                     this.IsLoading = false;
                     ServiceFactory.PdfGeneratedCountReceived -= ServiceFactory_PdfGeneratedCountReceived;
                     _ReportDataProxy = ServiceFactory.CreateMyReportsClient();
-                    _ReportDataProxy.FiletoClszipCompleted += new EventHandler<FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
+                    _ReportDataProxy.FiletoClszipCompleted += new EventHandler<FenraTo.ReportDataProxy.FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
                     _ReportDataProxy.FiletoClszipAsync(ReportsDetails[0].FileName);
                 }
                 else if (!string.IsNullOrWhiteSpace(ReportsDetails[0].ErrorDescription))

@@ -172,7 +172,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
             // Loading is cleared first so a failure below does not leave the busy indicator on.
             IsLoading = false;
             List<ListContainer> _list = null;
-            objAddon.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(objAddon_getClientlisttableCompleted);
+            objAddon.getClientlisttableCompleted -= new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(objAddon_getClientlisttableCompleted);
 
             try
             {

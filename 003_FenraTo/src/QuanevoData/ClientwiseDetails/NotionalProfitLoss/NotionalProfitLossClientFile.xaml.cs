@@ -251,7 +251,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                 {
                     objAddon = ServiceFactory.CreateAddonServiceClient();
                     IsLoading = true;
-                    objAddon.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(objAddon_getClientlisttableCompleted);
+                    objAddon.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(objAddon_getClientlisttableCompleted);
                     objAddon.getClientlisttableAsync(23, 0, "Clselprt", "Fibsacct1",  _ClientFilter, string.Empty, "Oracleyn");
                 }
                 else

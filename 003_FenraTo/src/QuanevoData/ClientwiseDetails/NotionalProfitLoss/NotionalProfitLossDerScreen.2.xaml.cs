@@ -39,7 +39,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
             // The client may already be gone when a late callback arrives. Returning here avoids
             // touching it.
             if (objQuanevo == null) return;
-            objQuanevo.getClientListCompleted -= new EventHandler<getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
+            objQuanevo.getClientListCompleted -= new EventHandler<FenraTo.QueryDataProxy.getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
             try {
                 // A LostFocus call comes from leaving the account code box. It resolves the
                 // account name and stores the owner code and name on the criteria, then loads data
@@ -257,7 +257,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
         /// </summary>
         private void _MainReportProxy_getClientlisttableCompleted(object sender, FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs e) {
             IsLoading = false;
-            _MainReportProxy.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(_MainReportProxy_getClientlisttableCompleted);
+            _MainReportProxy.getClientlisttableCompleted -= new EventHandler<FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs>(_MainReportProxy_getClientlisttableCompleted);
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out listClients, false)) {
                 if (listClients.Count > 0) {
                     txtAccName.Text = listClients[0].FIBSACCT;
@@ -273,7 +273,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
         #endregion
 
         private void objQuanevo_GetRolesDetailsCompleted(object sender, FenraTo.QueryDataProxy.GetRolesDetailsCompletedEventArgs e) {
-            objQuanevo.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(objQuanevo_GetRolesDetailsCompleted);
+            objQuanevo.GetRolesDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.GetRolesDetailsCompletedEventArgs>(objQuanevo_GetRolesDetailsCompleted);
 
             // Edit is enabled from the first role result only.
             if (e.Error != null)

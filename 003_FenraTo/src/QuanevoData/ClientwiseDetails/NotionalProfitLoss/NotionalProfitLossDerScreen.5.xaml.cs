@@ -66,6 +66,16 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
 
         }
 
+        /// <summary>
+        /// Titles the browse window and builds its columns from the layout GridColumnGenerator chose
+        /// for the screen's grid.
+        /// </summary>
+        private void CreateBrowseWindow()
+        {
+            mSearchBox.SearchTitle = string.Format("{0} - Browse Window", this.TitleHint);
+            mSearchBox.Generate(FieldHeader, FieldName, ColumnVisible, ColumnWidth, DataType, ColumnSummary, mSearchBox.GridControl, string.Empty, false);
+        }
+
         private void PrintClick() {
 
             mOptionHistory = ServiceFactory.CreateAddonServiceClient();
@@ -126,7 +136,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
                 objQuanevo = ServiceFactory.CreateQuanevoDataClient();
 
             if (tcOptionType == "brScripWiseD264") {
-                objQuanevo.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(objQuanevo_GetRolesDetailsCompleted);
+                objQuanevo.GetRolesDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.GetRolesDetailsCompletedEventArgs>(objQuanevo_GetRolesDetailsCompleted);
                 objQuanevo.GetRolesDetailsAsync("NOTIONALDELVIEW", string.Empty, string.Empty); // Notinal P & L (Delv) - Scrip Wise view
             }
         }

@@ -53,8 +53,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                 objQuanevo.getNotionalProfitLossCompleted -= new EventHandler<getNotionalProfitLossCompletedEventArgs>(objQuanevo_getNotionalProfitLossCompleted);
                 objQuanevo.getDematClientLstCompleted -= new EventHandler<getDematClientLstCompletedEventArgs>(objQuanevo_getDematClientLstCompleted);
                 objQuanevo.getDematpluspledgeholdingCompleted -= new EventHandler<getDematpluspledgeholdingCompletedEventArgs>(objQuanevo_getDematpluspledgeholdingCompleted);
-                objQuanevo.getClientListCompleted -= new EventHandler<getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
-                objQuanevo.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(objQuanevo_GetRolesDetailsCompleted);
+                objQuanevo.getClientListCompleted -= new EventHandler<FenraTo.QueryDataProxy.getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
+                objQuanevo.GetRolesDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.GetRolesDetailsCompletedEventArgs>(objQuanevo_GetRolesDetailsCompleted);
             }
 
             if (objReport != null)
@@ -67,7 +67,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
             if (_MainReportProxy != null)
             {
                 _MainReportProxy.Abort();
-                _MainReportProxy.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(_MainReportProxy_getClientlisttableCompleted);
+                _MainReportProxy.getClientlisttableCompleted -= new EventHandler<FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs>(_MainReportProxy_getClientlisttableCompleted);
             }
 
             // This client's completed events are not detached here, so it is aborted and dropped

@@ -27,6 +27,7 @@ using DevExpress.Xpf.Grid.LookUp;
 using FenraTo.CustomControl;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportProgressDuplexProxy;
+using tblld = Model.tblld;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
 {

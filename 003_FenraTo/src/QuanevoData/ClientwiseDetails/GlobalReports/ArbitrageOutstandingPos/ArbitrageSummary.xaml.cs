@@ -291,7 +291,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
             {
 
-                mWindowRep.getDosArbitrageSmryCompleted -= new EventHandler<getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
+                mWindowRep.getDosArbitrageSmryCompleted -= new EventHandler<FenraTo.ReportDataProxy.getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
 
                 IsLoading = false;
 
@@ -404,7 +404,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 IsLoading = false;
 
-                loWebSrv.getDosArbitrageSmryCompleted -= new EventHandler<getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
+                loWebSrv.getDosArbitrageSmryCompleted -= new EventHandler<FenraTo.QueryDataProxy.getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
 
                 if (e.Result != null)
 
@@ -716,7 +716,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 loWebSrv = ServiceFactory.CreateQuanevoDataClient();
 
-                loWebSrv.getDosArbitrageSmryCompleted += new EventHandler<getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
+                loWebSrv.getDosArbitrageSmryCompleted += new EventHandler<FenraTo.QueryDataProxy.getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
 
                 // The dates sent are those captured by the last Refresh, not the current editor
                 // values, so a print after editing dates without refreshing uses the older dates.
@@ -730,7 +730,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 mWindowRep = ServiceFactory.CreateMyReportsClient();
 
-                mWindowRep.getDosArbitrageSmryCompleted += new EventHandler<getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
+                mWindowRep.getDosArbitrageSmryCompleted += new EventHandler<FenraTo.ReportDataProxy.getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
 
                 mWindowRep.getDosArbitrageSmryAsync(tdStartdate, tdEnddate, tdMarketdate, tdProStartdate, tdProEnddate, tdProMarketDate, iServiceIndex, _PrintOptionsSC.OutputIndex, ioutputPutFormat, _PrintOptionsSC.cFileName, cUploadPath);
 
@@ -1049,7 +1049,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 loWebSrv.getArbitrageSummaryCompleted -= new EventHandler<getArbitrageSummaryCompletedEventArgs>(loWebSrv_getArbitrageSummaryCompleted);
 
-                loWebSrv.getDosArbitrageSmryCompleted -= new EventHandler<getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
+                loWebSrv.getDosArbitrageSmryCompleted -= new EventHandler<FenraTo.QueryDataProxy.getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
 
                 loWebSrv = null;
 
@@ -1061,7 +1061,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 mWindowRep.Abort();
 
-                mWindowRep.getDosArbitrageSmryCompleted -= new EventHandler<getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
+                mWindowRep.getDosArbitrageSmryCompleted -= new EventHandler<FenraTo.ReportDataProxy.getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
 
                 mWindowRep = null;
 

@@ -325,7 +325,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                 {
                     // The handler is detached only on success. After an error it stays attached
                     // for the next request.
-                    objquery.getBillsummaryInformationCompleted -= new EventHandler<getBillsummaryInformationCompletedEventArgs>(objquery_getBillsummaryInformationCompleted);
+                    objquery.getBillsummaryInformationCompleted -= new EventHandler<FenraTo.QueryDataProxy.getBillsummaryInformationCompletedEventArgs>(objquery_getBillsummaryInformationCompleted);
                     string FileName = e.Result.ZipName.ToString().Replace(".txt", "");
                     _objCashSegmentFilterCriteria.FileName = FileName + "|" + txtFileName.Text;
                     objquery.getBillSummaryDosReportCompleted += new EventHandler<getBillSummaryDosReportCompletedEventArgs>(objquery_getBillSummaryDosReportCompleted);
@@ -340,7 +340,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 
         private void objquery_getPortfolioDosFileCompleted(object sender, FenraTo.QueryDataProxy.getPortfolioDosFileCompletedEventArgs e)
         {
-            objquery.getPortfolioDosFileCompleted -= new EventHandler<getPortfolioDosFileCompletedEventArgs>(objquery_getPortfolioDosFileCompleted);
+            objquery.getPortfolioDosFileCompleted -= new EventHandler<FenraTo.QueryDataProxy.getPortfolioDosFileCompletedEventArgs>(objquery_getPortfolioDosFileCompleted);
             EnableControls(true);
             if (e.Result != null) CreateFile(e.Result.ZipName, e.Result.ZipStream, "Portfolio Position");
             else

@@ -398,7 +398,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 
                         DateTime lcStartdate = DateTime.ParseExact(CurrentCompany.GlobalStartdate, "dd/MM/yyyy", new CultureInfo("en-GB"));
                         DateTime lcEnddate = DateTime.ParseExact(CurrentCompany.GlobalEnddate, "dd/MM/yyyy", new CultureInfo("en-GB"));
-                        objservice.getBillsummaryInformationCompleted += new EventHandler<getBillsummaryInformationCompletedEventArgs>(objservice_getBillsummaryInformationCompleted);
+                        objservice.getBillsummaryInformationCompleted += new EventHandler<FenraTo.ReportDataProxy.getBillsummaryInformationCompletedEventArgs>(objservice_getBillsummaryInformationCompleted);
                         objservice.getBillsummaryInformationAsync((lcPrnExchange == "All") ? 1 : 0, (lcPrnExchange == "All") ? string.Empty : lcPrnExchange,
                             (lcPrnBookType == "All") ? 1 : 0, (lcPrnBookType == "All") ? string.Empty : lcBookTypeCode,
                             Convert.ToInt32(lcPrnSettlementFrom), Convert.ToInt32(lcPrnSettlementTo), lcClientfilter,
@@ -410,7 +410,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                         if (OptionType == "Cglobal255" && _TransactionsScreen.chkManStk.IsChecked.GetValueOrDefault() && _TransactionsScreen.chkManStk.IsChecked.HasValue)
                             _listParam.tnAngleselection = _listParam.tnAngleselection * 10;
                         int copies = (spNoOfCopies.Value == 0) || (spNoOfCopies.Value == 1) ? Convert.ToInt32(spNoOfCopies.Value) : 1;
-                        objservice.getPortfolioDosFileCompleted += new EventHandler<getPortfolioDosFileCompletedEventArgs>(objservice_getPortfolioDosFileCompleted);
+                        objservice.getPortfolioDosFileCompleted += new EventHandler<FenraTo.ReportDataProxy.getPortfolioDosFileCompletedEventArgs>(objservice_getPortfolioDosFileCompleted);
                         objservice.getPortfolioDosFileAsync(_listParam.tdStartdate, _listParam.tdEnddate, _listParam.tnIgnorefirmnumber, _listParam.tnAngleselection, CurrentCompany.BackEnd,
                             _listParam.tcMainstring, _listParam.tcSubstring, _listParam.tcClientfilter, _listParam.tnMarkethistory, _listParam.tdMarketDate, _listParam.tcFirmFilter,
                             cboSendOutputto.SelectedIndex, copies, txtFileName.Text, OptionType, cboOrderData.Text, false);
@@ -433,7 +433,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                             else if (OptionType == "glnocade2594")
                                 _listParam.tnAngleselection = 1;
                         }
-                        objservice.getCashSegmentDetailsCompleted += new EventHandler<getCashSegmentDetailsCompletedEventArgs>(objQuery_getCashSegmentDetailsCompleted);
+                        objservice.getCashSegmentDetailsCompleted += new EventHandler<FenraTo.ReportDataProxy.getCashSegmentDetailsCompletedEventArgs>(objQuery_getCashSegmentDetailsCompleted);
                         objservice.getCashSegmentDetailsAsync(_listParam.tnEntireExchange, _listParam.tcEXchangeCode, _listParam.tnEntirebooktype, _listParam.tcBooktypeCode, _listParam.tnStartsettlement,
                             _listParam.tnEndsettlement, _listParam.tdStartdate, _listParam.tdEnddate, _listParam.tnIgnorefirmnumber, _listParam.tnAngleselection, _listParam.tnDatasessionid, _listParam.tcBackend,
                             _listParam.tcMainstring, _listParam.tcSubstring, _listParam.tnIgnoreexchange, _listParam.tchavingfilter, _listParam.tcCashTransactiontype, _listParam.tlIgnorebroughtforward, _listParam.tcClientfilter,
