@@ -492,7 +492,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
             {
                 labelAccCode.Label = "Scrip Code";
                 txtAccName.NullText = "Scrip Name";
-                leAccCode.ShowTemplate = TemplateList.ScripNameTemplate;
+                leAccCode.ShowTemplate = MyLookUp.TemplateList.ScripNameTemplate;
                 leAccCode.PopupMaxWidth = 400;
                 navCrud.ShowBrowseData = false;
                 navCrud.EnableButton(ButtonType.Browse, false);
@@ -517,7 +517,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                 {
                     labelAccCode.Label = "Scrip Code";
                     txtAccName.NullText = "Scrip Name";
-                    leAccCode.ShowTemplate = TemplateList.ScripNameTemplate;
+                    leAccCode.ShowTemplate = MyLookUp.TemplateList.ScripNameTemplate;
                 }
                 leAccCode.PopupMaxWidth = 750;
                 // The options listed here keep the Browse button enabled. All other options in

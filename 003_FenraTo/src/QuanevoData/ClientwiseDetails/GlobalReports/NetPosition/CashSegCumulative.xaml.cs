@@ -34,7 +34,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         /// print paths branch on it. The dashboard sets it after construction.
         /// </summary>
         public string OptionType = string.Empty;
-        private bool IsDashBoard = false;
+        public bool IsDashBoard = false;
 
 
 
@@ -47,6 +47,41 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 
         private string[] _Exchanges = null;
         private string[] _Values = null;
+
+        // The selection criteria and the filters SelectionCriteria builds from the controls; the
+        // dashboard and the print window (CashSegmentCumulativeFile) read them.
+        public CashSegmentClientEntitySC objClientListCriteria = null;
+        internal CashSegmentClientEntitySC lnCashSegmentClientEntitySC = new CashSegmentClientEntitySC();
+        public string _ClientFilter = string.Empty;
+        internal string tcExchangeCode = string.Empty, tcBookType = string.Empty, tcFirmFilter = string.Empty,
+            tcProductfilter = string.Empty, tcScripFilter = string.Empty;
+        internal int tnEntireExchange = 0, tnBookType = 0, tnIgnoreFirmnumber = 0, tnIgnoreexchange = 0, tnMarkethistory = 0;
+        private int lnSettlementfrom = 0, lnSettlementto = 0;
+        private string BookTypeName = string.Empty, BookTypeSelected = string.Empty, SelectedText = string.Empty,
+            lcBooktypeSel = string.Empty, lcProductSel = string.Empty;
+        private bool ClientFilterAlredyAssigned = false;
+        private bool IsBrowseClick = false;
+        private bool? PageSkip = false;
+
+        // The column layout GridColumGenerator picks for the option, one pipe-separated entry per column.
+        private string lcFieldHeader = string.Empty, lcFieldName = string.Empty, lcColumnVisible = string.Empty,
+            lcColumnWidth = string.Empty, lcDataType = string.Empty, lcColumnSummary = string.Empty;
+        private string lcReportHeading = string.Empty, lcReportName = string.Empty, lcXmlfile = string.Empty;
+
+        private List<getClientlisttable> listClients = null;
+        private List<CashSegmentCumulativeSC> listNetFinalDel = null;
+        private List<getArbitrageCashDerivative> listNetFinalDel1 = null;
+        private List<CashTransactionSegSC> listTransFinalDel = null;
+        private List<ModelValtetoScheduler> mScheduledList = new List<ModelValtetoScheduler>();
+        private byte[] mResult = null;
+
+        private SearchBox grdColumnGenerate = null, mBROWGenrater = null;
+        private CashSegCumulative _frmZoom = null;
+        internal FenraTo.CustomControl.DuplexExportStatus DuplexExpStatus = null;
+        private FenraTo.QueryDataProxy.QuanevoDataServiceClient objClient = null;
+        private FenraTo.AddonProxy.AddonServiceClient mOptionHistory = null;
+        private FenraTo.iTradeProxy.iTradeServiceClient _proxyItrade = null;
+        private App app = (App)Application.Current;
 
         #endregion
 
@@ -85,6 +120,105 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                 GridColumGenerator();
         }
 
+        /// <summary>
+        /// All filter inputs of the screen are switched together, as EnableZoomControls does on the
+        /// zoom form.
+        /// </summary>
+        void EnableControls(bool llStatus1)
+        {
+            cbcExchange.IsEnabled = llStatus1;
+            cbcBookType.IsEnabled = llStatus1;
+            spnSettlement.IsEnabled = llStatus1;
+            spnSettleTo.IsEnabled = llStatus1;
+            cbcFirm.IsEnabled = llStatus1;
+            cboProduct.IsEnabled = llStatus1;
+            ddpFromDate.IsEnabled = llStatus1;
+            ddpToDate.IsEnabled = llStatus1;
+            ddpMktDate.IsEnabled = llStatus1;
+            leAccCode.IsEnabled = llStatus1;
+            txtAccName.IsEnabled = llStatus1;
+        }
+
+        /// <summary>
+        /// Shows the chosen client's code and name, as the dashboard fills them.
+        /// </summary>
+        private void SetClientcode(getClientlisttable _Client, bool tlFocus)
+        {
+            leAccCode.EditValue = _Client.OOWNCODE;
+            txtAccName.EditValue = _Client.FIBSACCT;
+            if (tlFocus) leAccCode.Focus();
+        }
+
+        /// <summary>
+        /// The client list GetClientList asked for fills the account lookup.
+        /// </summary>
+        void objClient_getCashSegClientListCompleted(object sender, FenraTo.QueryDataProxy.getCashSegClientListCompletedEventArgs e)
+        {
+            objClient.getCashSegClientListCompleted -= new EventHandler<FenraTo.QueryDataProxy.getCashSegClientListCompletedEventArgs>(objClient_getCashSegClientListCompleted);
+            IsLoading = false;
+            if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<getClientlisttable>>(e.Result, out listClients, false, "", ""))
+            {
+                leAccCode.ItemsSource = listClients;
+                leAccCode.IsEnabled = true;
+            }
+        }
+
+        void objUploader_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
+        {
+            objUploader.UploadError -= new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);
+            IsLoading = false;
+            MessageHelper.Show(e.Message, "Error");
+        }
+
+        /// <summary>
+        /// The browse window shows the columns GridColumGenerator chose for the option.
+        /// </summary>
+        private void GridBrowseWindow()
+        {
+            mBROWGenrater.SearchTitle = GetTitle() + " - Browse Window";
+            mBROWGenrater.Generate(lcFieldHeader, lcFieldName, lcColumnVisible, lcColumnWidth, lcDataType, lcColumnSummary, mBROWGenrater.GridControl, "", false, "", "");
+        }
+
+        /// <summary>
+        /// Closes every tab but the screen's own, as the dashboard's other tabs do.
+        /// </summary>
+        public void ClearZoomWindows()
+        {
+            if (TabControl.Items.Count > 1)
+            {
+                int count = TabControl.Items.Count;
+                for (int i = 1; i < count; i++)
+                {
+                    DXTabItem tab = (DXTabItem)TabControl.Items[i];
+                    if (tab != null)
+                    {
+                        var child = tab.Content as BaseControl;
+                        if (child != null && child.GetType().Name != "CashSegCumulative")
+                        {
+                            child.Dispose();
+                            tab.Content = null;
+                        }
+                    }
+                }
+                for (int i = count - 1; i > 0; i--)
+                    TabControl.Items.RemoveAt(i);
+            }
+        }
+
+        /// <summary>
+        /// The print window hands over the downloaded report data; Generatereport builds the report.
+        /// </summary>
+        public void ShowReport(CashSegListParam _listParam, CashSegmentClientEntitySC _objCashSegmentFilterCriteria, ModTurnoverSC _objSpecParam, string FileExt, bool? tlPageSkip, string tcClientFilter)
+        {
+            PageSkip = tlPageSkip;
+            Generatereport(_listParam, _objCashSegmentFilterCriteria, _objSpecParam, FileExt, tcClientFilter);
+        }
+
+        void CashSegCumulative_WritingProgress()
+        {
+            _PrintTruckLoader.ProgressValue++;
+        }
+
         public string GetTitle()
         {
             return "Global Report";
@@ -92,7 +226,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 
         public Control DefaultFocusableControl
         {
-            get { return txtAccCode; }
+            get { return leAccCode; }
         }
     }
 }
