@@ -233,19 +233,19 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 // Nothing in UpdateDpParam sets cBoid on the NSDL parameters, so this gate depends
                 // on a value set somewhere else.
                 if (_NSDLHolding != null && _NSDLHoldingParam != null && !string.IsNullOrWhiteSpace(_NSDLHoldingParam.cBoid))
-                    _NSDLHolding.GetMethodData(isNSDL: true);
+                    _NSDLHolding.GetMethodData(IsNSDL: true);
                
                 if (_NSDLInstruction != null && _NSDLInstructionParam != null && !string.IsNullOrWhiteSpace(_NSDLInstructionParam.cBoid))
-                    _NSDLInstruction.GetMethodData(isNSDL: true);
+                    _NSDLInstruction.GetMethodData(IsNSDL: true);
                 
                 if (_NSDLLedger != null && _NSDLLedgerParam != null && !string.IsNullOrWhiteSpace(_NSDLLedgerParam.cBoid))
-                    _NSDLLedger.GetMethodData(isNSDL: true);
+                    _NSDLLedger.GetMethodData(IsNSDL: true);
                 
                 if (_NSDLTransaction != null && _NSDLTransactionParam != null && !string.IsNullOrWhiteSpace(_NSDLTransactionParam.cBoid))
-                    _NSDLTransaction.GetMethodData(isNSDL: true);
+                    _NSDLTransaction.GetMethodData(IsNSDL: true);
               
                 if (_NSDLClientInfo != null && _NSDLClientInfoParam != null && !string.IsNullOrWhiteSpace(_NSDLClientInfoParam.cBoid))
-                    _NSDLClientInfo.GetMethodData(isNSDL:true);
+                    _NSDLClientInfo.GetMethodData(IsNSDL: true);
             }
             if (IsEnableCDSL)
             {
@@ -333,10 +333,10 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             _UltimateDeliveryStatus = new UltimateDeliveryStatus(FormTypeName.Screen,
                 vdpnumber.Replace(",", ";"),
                 dtpPoaDt.DateTime,
-                pOldClientCode: GetSelectedClient().OOWNCODE,
-                cFIRMCODE: GetSelectedClient().FIBSACCT,
-                txtAccHead: "",
-                OptName: _OptionName
+                _lcClientCode: GetSelectedClient().OOWNCODE,
+                _lcClientName: GetSelectedClient().FIBSACCT,
+                _lcBrCode: "",
+                _lcOptionName: _OptionName
                 );
             _UltimateDeliveryStatus.lytGrpSelection.Visibility = Visibility.Hidden;
             _UltimateDeliveryStatus.IsDashBoard = true;

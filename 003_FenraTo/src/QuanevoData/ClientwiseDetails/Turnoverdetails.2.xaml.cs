@@ -14,6 +14,7 @@ using System.ServiceModel;
 using System.Net.NetworkInformation;
 using DevExpress.Xpf.Editors;
 using DevExpress.XtraPrinting;
+using Model;
 namespace FenraTo.QuanevoData.ClientwiseDetails
 {
     public partial class Turnoverdetails

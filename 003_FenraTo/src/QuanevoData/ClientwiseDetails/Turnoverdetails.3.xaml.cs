@@ -35,7 +35,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             // The loading panel is shown again on every progress message. Each message reports
             // that more PDFs are done, which keeps the long run from looking idle.
             base.StartLoadingPanel("Loading");
-            FenraTo.ReportProgressDuplexProxy.ReportStatusByre mModReportStatus = e.ReportStatusn;
+            Model.ReportStatusByre mModReportStatus = e.ReportStatusn;
             // The duplex message carries the batch status as serialized bytes. It is turned back
             // into ReportStatus entries so each one can be matched to a grid row by client and
             // date.

@@ -332,7 +332,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
         /// ClientCode property is set; the lcClntCode argument is used only for the title. The
         /// callers must fill _DPParam, or _Marginparam for margins, before calling.
         /// </summary>
-        public void GetMethodData(bool IsNSDL, string lcClntCode,string lcClntName, string lcPOADate)
+        public void GetMethodData(bool IsNSDL, string lcClntCode = "", string lcClntName = "", string lcPOADate = "")
         {
             if (!String.IsNullOrWhiteSpace(ClientCode))
             {

@@ -892,7 +892,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat
                         EnableControls(false);
                         exch = string.Empty;
                         _settlement = 0;
-                        TalteTra.Helper.ExchBookSettle(cboExchangeBooktype, out exch, out exch, out _settlement,"");
+                        FenraTo.Helper.ExchBookSettle(cboExchangeBooktype, out exch, out exch, out _settlement,"");
                         getClientList();
                     }
 
@@ -1116,7 +1116,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat
             {
                 exch = string.Empty;
                 _settlement = 0;
-                TalteTra.Helper.ExchBookSettle(cboExchangeBooktype, out exch, out exch, out _settlement,"");
+                FenraTo.Helper.ExchBookSettle(cboExchangeBooktype, out exch, out exch, out _settlement,"");
                 if (FormType == FormTypeName.ClientWise)
                 {
                     objDelSharesDematCriteria.CashString = PrepareExchangeOption("Sauda");
@@ -1521,7 +1521,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat
             {
                 exch = string.Empty;
                 _settlement = 0;
-                TalteTra.Helper.ExchBookSettle(cboExchangeBooktype, out exch, out exch, out _settlement,"");
+                FenraTo.Helper.ExchBookSettle(cboExchangeBooktype, out exch, out exch, out _settlement,"");
             }
             strError = ValidateControls();
             if (strError == string.Empty)

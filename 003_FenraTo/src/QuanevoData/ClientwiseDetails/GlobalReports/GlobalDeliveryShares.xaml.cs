@@ -1146,7 +1146,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
             }
             if (IsBrowseClick)
             {
-                listNetFinalDel = DeCompressor.Execute(_ListContainer[0].ListItem);
+                listNetFinalDel = DeCompressor.Execute<List<NotionalProfitLossDerEntity>>(_ListContainer[0].ListItem);
                 mSearchBox.GridControl.ItemsSource = listNetFinalDel.OrderBy(i => (i.ClientName + i.ScripName));
 
 
@@ -1159,7 +1159,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                 if (listNetFinalDel != null)
                 {
                     listNetFinalDel.ForEach(x => x.GridExpand = false);
-                    if (_ListContainer != null) listNetFinalDel = DeCompressor.Execute(_ListContainer[0].ListItem);
+                    if (_ListContainer != null) listNetFinalDel = DeCompressor.Execute<List<NotionalProfitLossDerEntity>>(_ListContainer[0].ListItem);
                     gridUltimateStatusDel.ItemsSource = listNetFinalDel;
 
                     if (FormType == FormTypeName.Client && POptionType == "GlobalZoom" &&
@@ -1188,12 +1188,12 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                 if (DeCompressor.ErrorHandle(e.Error) &&
                     DeCompressor.Execute(e.Result, out _ListContainer))
                 {
-                    cboFirmCriteria.ItemsSource = listFirmDetails = DeCompressor.Execute(_ListContainer[0].ListItem);
+                    cboFirmCriteria.ItemsSource = listFirmDetails = DeCompressor.Execute<List<AllCompanies>>(_ListContainer[0].ListItem);
                     cboFirmCriteria.SelectedText = lcFirmFilter;
 
                     cboFirmCriteria.SelectedItem = listFirmDetails.Where(p => p.Firmnumber.Equals(CurrentCompany.Firmnumber)).First();
 
-                    cboProduct.ItemsSource = listProduct = DeCompressor.Execute(_ListContainer[1].ListItem);
+                    cboProduct.ItemsSource = listProduct = DeCompressor.Execute<List<ProductMaster>>(_ListContainer[1].ListItem);
                     objUltimateStatusDeliveryCriteria.ProductCode = Convert.ToString(listProduct[0].NPRODUCTCODE);
 
                     cboProduct.SelectedItem = listProduct[0];

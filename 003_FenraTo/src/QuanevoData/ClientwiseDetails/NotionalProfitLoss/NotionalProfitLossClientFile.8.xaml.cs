@@ -422,7 +422,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                         // Every form served by the notional client list loads through the same
                         // call. UltimateStatus has its own loader, and any other FormName loads
                         // nothing.
-                        if (FormName == FormNameDefined.NotionalProfitLoss || FormName == FormNameDefined.Transaction ||
+                        if (FormName == FormNameDefined.Notional || FormName == FormNameDefined.Transaction ||
                             FormName == FormNameDefined.RunningBalance ||
                             FormName == FormNameDefined.DelSharesDemat || FormName == FormNameDefined.DeliveryPosition
                             || FormName == FormNameDefined.Collateral)

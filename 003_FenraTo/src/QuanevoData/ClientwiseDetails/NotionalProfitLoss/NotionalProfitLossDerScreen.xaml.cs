@@ -28,6 +28,7 @@ using FenraTo.CustomControl;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportProgressDuplexProxy;
 using tblld = Model.tblld;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
 {

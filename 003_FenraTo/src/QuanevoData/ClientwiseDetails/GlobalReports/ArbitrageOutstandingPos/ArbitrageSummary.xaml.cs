@@ -160,7 +160,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
             {
 
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
 
@@ -271,7 +271,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 EnableDisable(true);
 
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
 
@@ -386,7 +386,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
                 // it runs once the current handler has finished.
                 this.Dispatcher.BeginInvoke(new Action(() => { dtxtStartDate.Focus(); }));
 
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
 
@@ -464,7 +464,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
 
 
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
 
@@ -837,7 +837,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 IsLoading = false;
 
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
 
@@ -963,7 +963,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 {
 
-                    LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                    LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
                 }
 

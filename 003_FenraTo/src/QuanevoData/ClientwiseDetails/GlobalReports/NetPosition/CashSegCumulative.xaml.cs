@@ -68,7 +68,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
             lcColumnWidth = string.Empty, lcDataType = string.Empty, lcColumnSummary = string.Empty;
         private string lcReportHeading = string.Empty, lcReportName = string.Empty, lcXmlfile = string.Empty;
 
-        private List<getClientlisttable> listClients = null;
+        internal List<getClientlisttable> listClients = null;
         private List<CashSegmentCumulativeSC> listNetFinalDel = null;
         private List<getArbitrageCashDerivative> listNetFinalDel1 = null;
         private List<CashTransactionSegSC> listTransFinalDel = null;
