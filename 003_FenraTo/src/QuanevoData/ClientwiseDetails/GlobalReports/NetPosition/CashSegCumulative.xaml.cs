@@ -5,6 +5,7 @@ using Model;
 using Microsoft.Win32;
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using System.Timers;
 using System.Windows;
 using System.Windows.Controls;
@@ -82,6 +83,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         private FenraTo.AddonProxy.AddonServiceClient mOptionHistory = null;
         private FenraTo.iTradeProxy.iTradeServiceClient _proxyItrade = null;
         private App app = (App)Application.Current;
+        private List<EmailLogGrid> _EmailLogStatus = null;
+        private FenraTo.ReportProgressDuplexProxy.ReportProgressServiceClient _ReportProgressDuplexProxy = null;
 
         #endregion
 
@@ -218,6 +221,198 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         {
             _PrintTruckLoader.ProgressValue++;
         }
+
+        #region Commands (the action controls' functions)
+
+        /// <summary>
+        /// Checks the filters as the other cumulative screens do, then loads the grid.
+        /// </summary>
+        private void OkClick()
+        {
+            EnableControls(false);
+            string lModuleName = string.Empty;
+            Control lControl = null;
+            if (string.IsNullOrWhiteSpace(cbcFirm.Text))
+            { lModuleName = "Firm"; lControl = cbcFirm; }
+            else if (string.IsNullOrWhiteSpace(cbcExchange.Text))
+            { lModuleName = "Exchange"; lControl = cbcExchange; }
+            else if (string.IsNullOrWhiteSpace(cboProduct.Text))
+            { lModuleName = "Product"; lControl = cboProduct; }
+            else if (string.IsNullOrWhiteSpace(cbcBookType.Text))
+            { lModuleName = "Booktype"; lControl = cbcBookType; }
+
+            if (lModuleName != "")
+            {
+                MessageHelper.Show(lModuleName + " cannot be left empty", "Message", lControl);
+                grConCashSegCul.ItemsSource = null;
+                EnableControls(true);
+            }
+            else if (Int32.Parse(spnSettlement.Text) > Int32.Parse(spnSettleTo.Text))
+            {
+                MessageHelper.Show("Settlement From No. cannot be greater than End No.", "Message", cbcFirm);
+                grConCashSegCul.ItemsSource = null;
+                EnableControls(true);
+            }
+            else if (!Helper.DateCheck(ddpFromDate, ddpToDate, CurrentCompany.Startdate, CurrentCompany.Enddate, ddpFromDate))
+            {
+                grConCashSegCul.ItemsSource = null;
+                EnableControls(true);
+            }
+            else
+                FinalCashSegmentCumul(OptionType, false);
+        }
+
+        private void RefreshClick()
+        {
+            FinalCashSegmentCumul(OptionType, false);
+        }
+
+        /// <summary>
+        /// Print and mail go through the print window, which offers the outputs.
+        /// </summary>
+        private void PrintClick(bool tlZoom)
+        {
+            CashSegmentCumulativeFile _PrintWindow = new CashSegmentCumulativeFile(OptionType, this, cbcFirm.Text, cbcExchange.Text, cbcBookType.Text,
+                cboProduct.Text, spnSettlement.Text, spnSettleTo.Text, ddpFromDate.DateTime, ddpToDate.DateTime, tcBookType, _ClientFilter);
+            _PrintWindow.ShowDialog();
+        }
+
+        private void EmailClick(bool tlZoom)
+        {
+            PrintClick(tlZoom);
+        }
+
+        private void ExcelClick(bool tlZoom)
+        {
+            GridControl lGrid = tlZoom && _frmZoom != null ? _frmZoom.grConCashSegCul : grConCashSegCul;
+            string fileName = TalteTra.ExportToExcel.ExportDataGrid(lGrid, "GlobalReport", "GlobalReport", GetTitle(), CurrentCompany.Telnofen, "", "", AppResources.XLVersion, 0);
+            if (!string.IsNullOrWhiteSpace(fileName)) MessageHelper.Show(fileName, "Export Done");
+        }
+
+        private void InfoClick(bool tlZoom)
+        {
+            if (tlZoom && _frmZoom != null) _frmZoom.ShowShortcutKeyInfo = true;
+            else ShowShortcutKeyInfo = true;
+        }
+
+        /// <summary>
+        /// Sets the screen up for OptionType (labels, default dates, a new criteria object) before
+        /// the dashboard fills the filters.
+        /// </summary>
+        public void GetMethodtype()
+        {
+            SetDefaultValues();
+        }
+
+        /// <summary>
+        /// Builds the criteria from the filters (SelectionCriteria) and asks for the rows, with the
+        /// parameters the print window sends for the same option.
+        /// </summary>
+        public void FinalCashSegmentCumul(string tcOptionType, bool tlDashBoard, string tcClientCode = "")
+        {
+            try
+            {
+                if (!IsLoading) IsLoading = true;
+                if (objClientListCriteria == null) objClientListCriteria = new CashSegmentClientEntitySC();
+                if (!string.IsNullOrWhiteSpace(tcClientCode)) objClientListCriteria.OOWNCODE = tcClientCode;
+                SelectionCriteria(tcOptionType);
+                EnableControls(false);
+                System.Globalization.CultureInfo lCulture = new System.Globalization.CultureInfo("en-GB");
+                DateTime ldtFrom = DateTime.ParseExact(Helper.year4Dig(ddpFromDate.DisplayText), "dd/MM/yyyy", lCulture);
+                DateTime ldtTo = DateTime.ParseExact(Helper.year4Dig(ddpToDate.DisplayText), "dd/MM/yyyy", lCulture);
+                DateTime ldtMarket = DateTime.ParseExact(Helper.year4Dig(ddpMktDate.DisplayText), "dd/MM/yyyy", lCulture);
+                grConCashSegCul.ItemsSource = null;
+                objClient = ServiceFactory.CreateQuanevoDataClient();
+                objClient.getCashSegmentDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.getCashSegmentDetailsCompletedEventArgs>(objClient_getCashSegmentDetailsCompleted);
+                objClient.getCashSegmentDetailsAsync(tnEntireExchange, tnEntireExchange == 0 ? cbcExchange.Text : "", tnBookType, tnBookType == 0 ? tcBookType : "",
+                    lnSettlementfrom, lnSettlementto, ldtFrom, ldtTo, tnIgnoreFirmnumber, objClientListCriteria.AngleSelection, 0, CurrentCompany.BackEnd,
+                    string.Empty, string.Empty, tnIgnoreexchange, string.Empty, string.Empty, false, _ClientFilter, 0, tnMarkethistory, ldtMarket,
+                    tcFirmFilter, tcProductfilter, tcScripFilter, tcOptionType, objClientListCriteria.EntireAccounts, string.Empty,
+                    chkinclude.IsChecked.GetValueOrDefault(), chkpickup.IsChecked.GetValueOrDefault() ? 1 : 0);
+            }
+            catch (Exception e)
+            {
+                IsLoading = false;
+                EnableControls(true);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+            }
+        }
+
+        void objClient_getCashSegmentDetailsCompleted(object sender, FenraTo.QueryDataProxy.getCashSegmentDetailsCompletedEventArgs e)
+        {
+            objClient.getCashSegmentDetailsCompleted -= new EventHandler<FenraTo.QueryDataProxy.getCashSegmentDetailsCompletedEventArgs>(objClient_getCashSegmentDetailsCompleted);
+            IsLoading = false;
+            EnableControls(true);
+            if (!DeCompressor.ErrorHandle(e.Error, string.Empty)) return;
+            if (OptionType == "ArbitrageO1672")
+            {
+                if (DeCompressor.Execute<List<getArbitrageCashDerivative>>(e.Result, out listNetFinalDel1))
+                    grConCashSegCul.ItemsSource = listNetFinalDel1;
+            }
+            else if (DeCompressor.Execute<List<CashSegmentCumulativeSC>>(e.Result, out listNetFinalDel))
+                grConCashSegCul.ItemsSource = listNetFinalDel;
+        }
+
+        void objUploader_FileUploadCompleted(object sender, DevExpress.Xpf.Controls.UploadItemEventArgs e)
+        {
+            objUploader.FileUploadCompleted -= new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(objUploader_FileUploadCompleted);
+            IsLoading = false;
+        }
+
+        /// <summary>
+        /// Per-client PDFs for the clients the print window listed: the report server writes them
+        /// through the progress service, and the status tab follows each client.
+        /// </summary>
+        public void GenIndividualPDF(ModTurnoverSC _objSpecParam, List<EmailLogGrid> _objPDFClient, clsZipFile _ClientDet, string tcClFileName, string tcOptionType,
+            CashSegListParam _listParam, int _EntireAccount, string tnReportOutput, bool _ShowDebitSSI, int _ShowPickup)
+        {
+            if (DuplexExpStatus == null) DuplexExpStatus = new FenraTo.CustomControl.DuplexExportStatus();
+            AddTabItem(DuplexExpStatus, "Export Status");
+            DuplexExpStatus.myFlipper.StartTimer();
+            _EmailLogStatus = _objPDFClient;
+            DuplexExpStatus.IntializeGrid(_objPDFClient);
+
+            _ReportProgressDuplexProxy = ServiceFactory.CreateReportProgressServiceClient();
+            _ReportProgressDuplexProxy.getCashSegmentDetailsPDFCompleted += new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(_ReportProgressDuplexProxy_getCashSegmentDetailsPDFCompleted);
+            _ReportProgressDuplexProxy.getCashSegmentDetailsPDFAsync(tcClFileName, _listParam.tnEntireExchange, _listParam.tcEXchangeCode, _listParam.tnEntirebooktype,
+                _listParam.tcBooktypeCode, _listParam.tnStartsettlement, _listParam.tnEndsettlement, _listParam.tdStartdate, _listParam.tdEnddate,
+                _listParam.tnIgnorefirmnumber, _listParam.tnAngleselection, _listParam.tnDatasessionid, _listParam.tcBackend, _listParam.tcMainstring,
+                _listParam.tcSubstring, _listParam.tnIgnoreexchange, _listParam.tchavingfilter, _listParam.tcCashTransactiontype, _listParam.tlIgnorebroughtforward,
+                _listParam.tcClientfilter, _listParam.tnIgnoreExtra, _listParam.tnMarkethistory, _listParam.tdMarketDate, _listParam.tcFirmFilter,
+                _listParam.tcProductfilter, _listParam.tcScripFilter, tcOptionType, _EntireAccount, tnReportOutput, _ShowDebitSSI, _ShowPickup,
+                _listParam.tcSpecialMessage);
+
+            ServiceFactory.PdfGeneratedCountReceived += new ServiceFactory.PdfGeneratedCountRecd(_ReportProgressDuplexProxy_PdfGeneratedCountReceived);
+            DuplexExpStatus.PDFCompleted += (s1, e1) =>
+            {
+                ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(_ReportProgressDuplexProxy_PdfGeneratedCountReceived);
+            };
+        }
+
+        void _ReportProgressDuplexProxy_getCashSegmentDetailsPDFCompleted(object sender, System.ComponentModel.AsyncCompletedEventArgs e)
+        {
+            IsLoading = false;
+            DuplexExpStatus.myFlipper.StopTimer();
+        }
+
+        void _ReportProgressDuplexProxy_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
+        {
+            ReportStatusByre _ReportStatus = e.ReportStatusn;
+            var _ReportSt = (List<ReportStatus>)Serialization.Server.Deserialize(_ReportStatus.ClientDetails);
+            foreach (ReportStatus item in _ReportSt)
+            {
+                _EmailLogStatus.Where(X => X.CCLIENTCODE.Trim() == item.ClientID.Trim()).ToList().ForEach(Z =>
+                {
+                    Z.CSENDSTATUS = item.Status;
+                    Z.ErrorDescription = item.ErrorDescription;
+                    Z.FILENAME = item.FileName;
+                    Z.FILELOCATION = item.FileLocation;
+                });
+                DuplexExpStatus.StatusUpdate(_EmailLogStatus, item.Status, "PDF File Generation Completed");
+            }
+        }
+
+        #endregion
 
         public string GetTitle()
         {
