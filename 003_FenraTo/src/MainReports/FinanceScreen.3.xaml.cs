@@ -531,6 +531,23 @@ namespace FenraTo.MainReports
             }
         }
 
+        /// <summary>
+        /// Called by FinancePrint with the output chosen there: the report service names the
+        /// statement files for the grid filter, and ShowReport sends them to that output.
+        /// </summary>
+        public void PrintStatement(string OptType, bool chkSingleLine, bool blwhatsappcall)
+        {
+            this.IsLoading = true;
+            objReport = ServiceFactory.CreateMyReportsClient();
+            objReport.GetFinancialReportNameCompleted += (s, e) =>
+            {
+                this.IsLoading = false;
+                if (DeCompressor.ErrorHandle(e.Error) && e.Result != null && e.Result.Count > 0)
+                    ShowReport(e.Result, objFilterOfGrid, objFilterCriteria, objFilterOfGrid.StartDate, objFilterOfGrid.EndDate, chkSingleLine, OptType, e._ClientDet, blwhatsappcall);
+            };
+            objReport.GetFinancialReportNameAsync(objFilterCriteria, objFilterOfGrid, IsLedgerTableUsed, OptType);
+        }
+
        
         private void LookUpKeyDown(object sender, KeyEventArgs e)
         {
