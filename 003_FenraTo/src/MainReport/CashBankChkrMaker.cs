@@ -21,6 +21,7 @@ using System.ServiceModel;
 using System.Windows;
 using System.Windows.Input;
 using System.Globalization;
+using FenraTo.Web.Reports.MainReport;
 
 
 namespace FenraTo.MainReport

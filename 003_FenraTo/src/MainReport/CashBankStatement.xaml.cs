@@ -33,6 +33,7 @@ using DevExpress.Xpf.Core.DataSources;
 using DevExpress.Xpf.Core.Native;
 using DevExpress.XtraReports.UserDesigner.DocumentExplorer;
 using DevExpress.XtraRichEdit.API.Native;
+using FenraTo.Web.Reports.MainReport;
 
 namespace FenraTo.MainReport
 {

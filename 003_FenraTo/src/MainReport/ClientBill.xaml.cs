@@ -2472,7 +2472,7 @@ namespace FenraTo.MainReport
 
         void _ReportProgressDuplexProxy_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
         {
-            ReportProgressDuplexProxy.ReportStatusByre rsb = e.ReportStatusn;
+            Model.ReportStatusByre rsb = e.ReportStatusn;
             List<ReportStatus> rs = (List<ReportStatus>)Serialization.Server.Deserialize(rsb.ClientDetails);
 
             foreach (ReportStatus item in rs)

@@ -93,7 +93,7 @@ namespace FenraTo.MainReport
         void _InitialloReportProgressServiceClient_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
         {
             StartLoadingPanel("Loading");
-            FenraTo.ReportProgressDuplexProxy.ReportStatusByre rsb = e.ReportStatusn;
+            Model.ReportStatusByre rsb = e.ReportStatusn;
             var Clientsstat = (List<ReportStatus>)Server.Deserialize(rsb.ClientDetails);
             foreach (var item in Clientsstat)
             {
@@ -253,7 +253,7 @@ namespace FenraTo.MainReport
 
         void _ReportProgressduplexformdb_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
         {
-            FenraTo.ReportProgressDuplexProxy.ReportStatusByre rsb = e.ReportStatusn;
+            Model.ReportStatusByre rsb = e.ReportStatusn;
             var Clientsstat = (List<ReportStatus>)Server.Deserialize(rsb.ClientDetails);
             foreach (var item in Clientsstat)
             {

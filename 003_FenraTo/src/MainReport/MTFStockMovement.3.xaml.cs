@@ -181,6 +181,26 @@ namespace FenraTo.MainReport
             if (refclick != false)
                 grdmtfstock.ShowLoadingPanel = true;
         }
+
+        /// <summary>
+        /// Columns of the stock movement grid for the POA / non-POA lists; the callers pass the
+        /// account's POA flag, and the grid shows it in its own POA Flag column, so the columns are
+        /// the same for either flag.
+        /// </summary>
+        void GridColumnGenerator(string tcPoaFlag)
+        {
+            GridColumnGenerator5(grdmtfstock);
+        }
+
+        /// <summary>
+        /// Columns of the account search window, filled by getClientList with getClientlisttable rows.
+        /// </summary>
+        void SearchGridColumnGenerator()
+        {
+            SearchBox vSearchBox = new SearchBox();
+            search.GridControl.Columns.Clear();
+            vSearchBox.Generate("Client Code|Client Name|Branch Code", "OOWNCODE|FIBSACCT|BRCODE", "Y|Y|Y", "150|320|100", "C|C|C", "N|N|N", search.GridControl, "", false, "", "");
+        }
         #endregion Grid column generator
 
         #region Shortcut key

@@ -404,7 +404,7 @@ namespace FenraTo.MainReport
             try
             {
 
-                FenraTo.ReportProgressDuplexProxy.ReportStatusByre _ReportByres = e.ReportStatusn;
+                Model.ReportStatusByre _ReportByres = e.ReportStatusn;
 
                 _ReportStatus = (List<ReportStatus>)Server.Deserialize(_ReportByres.ClientDetails);
 

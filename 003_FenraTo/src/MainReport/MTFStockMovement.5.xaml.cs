@@ -82,7 +82,7 @@ namespace FenraTo.MainReport
             ((System.Windows.Controls.Control)cbcProduct).IsEnabled = false;
 
             chkProdFlag = false;
-            (cbcProduct as LookUpEdit).SelectAllItems();
+            cbcProduct.SelectAllItems();
         }
 
         private void chkProduct_Unchecked(object sender, System.Windows.RoutedEventArgs e)

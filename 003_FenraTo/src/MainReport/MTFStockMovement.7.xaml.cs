@@ -29,6 +29,7 @@ namespace FenraTo.MainReport
         internal LayoutGroup lyPoatoNonPoa;
         internal LayoutGroup lgFundedstock;
         internal CheckEdit chkPoatoNonpoa;
+        internal LayoutItem lblFile;
         internal TextEdit txtFileName;
         internal Button btnPath;
         internal LayoutItem lbldtStart;
@@ -96,6 +97,7 @@ namespace FenraTo.MainReport
         internal ButtonInfo btnInfSearch1;
         internal LayoutGroup lyProduc;
         internal CheckEdit chkProduct;
+        internal LayoutItem lblProduct;
         internal ComboBoxEdit cbcProduct;
         internal LayoutGroup lgchequeno;
         internal LayoutItem laypay;
@@ -132,10 +134,18 @@ namespace FenraTo.MainReport
         internal EvraNex viewmtfstockmovre;
         internal LayoutGroup lguccmod;
         internal GridControl gridScanDocumentDetail;
+        internal GridColumn cTermcode;
         internal GridColumn ClientCode;
         internal GridColumn ClientName;
         internal GridColumn cPAN;
+        internal GridColumn cUccCategory;
         internal GridColumn fielddescription;
+        internal GridColumn olddata;
+        internal GridColumn newdata;
+        internal GridColumn requesttype;
+        internal GridColumn moddate;
+        internal GridColumn maker;
+        internal GridColumn checker;
         internal EvraNex grVWScanDocumentDetail;
 		/// <summary>
 		/// Handles the category lookup reply; which grid gets the data and which slot of the

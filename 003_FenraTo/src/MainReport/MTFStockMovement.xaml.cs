@@ -63,12 +63,12 @@ namespace FenraTo.MainReport
                     btnBasic.ShowExport = true;
                     tcOpt = "CanaraClient";
                     // The four client, bank, DP and product grids are laid out by section name.
-                    // The names must match what GridColumnGeneratorCanaraBank expects, or the grid
+                    // The names must match what GridColumnGeneratorSelvetoBank expects, or the grid
                     // gets no columns.
-                    GridColumnGeneratorCanaraBank("Client", gridCanaraclient);
-                    GridColumnGeneratorCanaraBank("ClientBank", gridCanaraclientbnk);
-                    GridColumnGeneratorCanaraBank("DP", gridCanaradp);
-                    GridColumnGeneratorCanaraBank("ProductDetails", gridProductDet);
+                    GridColumnGeneratorSelvetoBank("Client", gridCanaraclient);
+                    GridColumnGeneratorSelvetoBank("ClientBank", gridCanaraclientbnk);
+                    GridColumnGeneratorSelvetoBank("DP", gridCanaradp);
+                    GridColumnGeneratorSelvetoBank("ProductDetails", gridProductDet);
                     lygclientbnk.Visibility = Visibility.Visible;
                     lygridmtf.Visibility = Visibility.Collapsed;
                 }
@@ -199,11 +199,11 @@ namespace FenraTo.MainReport
                     dgvCaneradp.ReportCode = "978";
                     dgvProdctDet.ReportCode = "979";
                     dgvIntro.ReportCode = "980";
-                    GridColumnGeneratorCanaraBank("BranchStat", gridCanaraclient);
-                    GridColumnGeneratorCanaraBank("RegionStat", gridCanaraclientbnk);
-                    GridColumnGeneratorCanaraBank("ZonalStat", gridCanaradp);
-                    GridColumnGeneratorCanaraBank("FamilyStat", gridProductDet);
-                    GridColumnGeneratorCanaraBank("IntroStat", gridIntro);
+                    GridColumnGeneratorSelvetoBank("BranchStat", gridCanaraclient);
+                    GridColumnGeneratorSelvetoBank("RegionStat", gridCanaraclientbnk);
+                    GridColumnGeneratorSelvetoBank("ZonalStat", gridCanaradp);
+                    GridColumnGeneratorSelvetoBank("FamilyStat", gridProductDet);
+                    GridColumnGeneratorSelvetoBank("IntroStat", gridIntro);
                     ShortCutBind();
                     // The live statistics screen starts with its refresh interval at 0 and the
                     // transaction date as its date. The timer setting is applied when the spin

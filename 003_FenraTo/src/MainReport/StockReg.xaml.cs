@@ -21,6 +21,7 @@ using System.IO;
 using FenraTo.CustomControl;
 using FenraTo.LDErrorWriter;
 using ButtonType = AppControls.ButtonType;
+using FenraTo.Web.Reports;
 
 
 //MainReports->Stock Register//
@@ -880,7 +881,7 @@ namespace FenraTo.MainReport
         /// </summary>
         void proxy_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
         {
-            ReportProgressDuplexProxy.ReportStatusByre reportStatus = e.ReportStatusn;
+            Model.ReportStatusByre reportStatus = e.ReportStatusn;
             List<ReportStatus> lstStatus = (List<ReportStatus>)Serialization.Server.Deserialize(reportStatus.ClientDetails);
             foreach (ReportStatus item in lstStatus)
             {

@@ -21,6 +21,7 @@ using FenraTo.CustomControl;
 using FenraTo.ReportProgressDuplexProxy;
 using DevExpress.Xpf.Editors;
 using ButtonType = AppControls.ButtonType;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.MainReport
 {

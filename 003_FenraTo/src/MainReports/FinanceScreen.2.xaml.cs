@@ -323,7 +323,7 @@ namespace FenraTo.MainReports {
 
         void _ReportProgressDuplexProxy_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e) {
 
-            ReportProgressDuplexProxy.ReportStatusByre _ReportStatusn = e.ReportStatusn;
+            Model.ReportStatusByre _ReportStatusn = e.ReportStatusn;
 
             // ClientDetails holds a serialized List<ReportStatus>, one entry for each client
             // reported in this push.

@@ -15,6 +15,7 @@ using DevExpress.XtraReports.UI;
 using System.Windows.Threading;
 using FenraTo.LDErrorWriter;
 using System.Windows.Controls.Primitives;
+using FenraTo.Web.Reports;
 
 
 namespace FenraTo.MainReports

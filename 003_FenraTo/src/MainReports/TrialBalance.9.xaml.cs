@@ -26,6 +26,7 @@ using System.IO.IsolatedStorage;
 using System.Windows.Resources;
 using System.Windows.Markup;
 using System.Windows.Threading;
+using FenraTo.Web.Reports;
 
 
 

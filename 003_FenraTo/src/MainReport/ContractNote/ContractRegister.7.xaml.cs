@@ -22,6 +22,7 @@ using FenraTo.ReportDataProxy;
 
 using LookUpEdit = DevExpress.Xpf.Grid.LookUp.LookUpEdit;
 using TextEdit = DevExpress.Xpf.Editors.TextEdit;
+using FenraTo.Web;
 
 namespace FenraTo.MainReport.ContractNote
 {

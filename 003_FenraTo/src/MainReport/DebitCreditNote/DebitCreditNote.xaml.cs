@@ -10,6 +10,7 @@ using System.Reflection;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
+using FenraTo.Web.Reports;
 #endregion
 
 namespace FenraTo.MainReport.DebitCreditNote
@@ -523,7 +524,7 @@ namespace FenraTo.MainReport.DebitCreditNote
             if (ccboSendOutput.DisplayText == "Window Preview")
             {
                 DeCompressor.UnZipFile(e.Result, ".xml");
-                var NBCStockStmt = new NBCStockStmt();
+                var NBCStockStmt = new FenraTo.Web.Reports.NBCStockStmt();
 
                 NBCStockStmt.Parameters["tcTelnoFen"].Value = CurrentCompany.Telnofen;
                 NBCStockStmt.Parameters["tcfinanceyear"].Value = CurrentCompany.FinancialYear;
@@ -1405,7 +1406,7 @@ namespace FenraTo.MainReport.DebitCreditNote
         private void _loReportProgressServiceClient_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
         {
             StartLoadingPanel("Loading");
-            ReportProgressDuplexProxy.ReportStatusByre loStatus = e.ReportStatusn;
+            Model.ReportStatusByre loStatus = e.ReportStatusn;
             List<Model.ReportStatus> lstStatus = (List<Model.ReportStatus>)Serialization.Server.Deserialize(loStatus.ClientDetails);
             foreach (Model.ReportStatus item in lstStatus)
             {

@@ -20,6 +20,7 @@ using DevExpress.Xpf.Editors;
 using FenraTo.LDErrorWriter;
 using System.Globalization;
 using System.Windows.Threading;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.MainReport.DematReconcilation
 {

@@ -30,6 +30,7 @@ using Microsoft.Win32;
 using System.Windows.Forms;
 using System.Windows.Threading;
 using Microsoft.VisualBasic;
+using FenraTo.Web.Reports;
 
 
 namespace FenraTo.MainReport.PLStatement

@@ -43,7 +43,7 @@ namespace FenraTo.MainReport.PLStatement
                 // through to the periodical profit-and-loss report.
                 if (lcOptionType == "BalanceShe1925")
                 {
-                    Web.MonthBreakupBalance loRpt = new Web.MonthBreakupBalance();
+                    Web.Reports.MonthBreakupBalance loRpt = new Web.Reports.MonthBreakupBalance();
                     loRpt.Parameters["hdMainHeading"].Value = "MONTHLY BREAKUP BALANCE FOR F. Y. : " + PreFinancialYear;
                     // Report number 358 tells this layout apart from the schedule variant, which
                     // uses 359.
@@ -159,7 +159,7 @@ namespace FenraTo.MainReport.PLStatement
                 // through to the periodical profit-and-loss report.
                 if (lcOptionType == "Schedule1922")
                 {
-                    Web.MonthBreakupBalance loRpt = new Web.MonthBreakupBalance();
+                    Web.Reports.MonthBreakupBalance loRpt = new Web.Reports.MonthBreakupBalance();
                     // There is no year suffix here, unlike the balance sheet heading.
                     loRpt.Parameters["hdMainHeading"].Value = "MONTHLY BREAKUP BALANCE";
                     loRpt.Parameters["hdReportNo"].Value = "359";

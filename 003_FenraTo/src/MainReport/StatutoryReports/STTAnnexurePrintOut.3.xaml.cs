@@ -13,6 +13,7 @@ using FenraTo.ReportProgressDuplexProxy;
 using Microsoft.Win32;
 using AppControls;
 using ErrorWindow = AppControls.ErrorWindow;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.MainReport.StatutoryReports
 {

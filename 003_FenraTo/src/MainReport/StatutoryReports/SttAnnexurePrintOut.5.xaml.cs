@@ -420,7 +420,7 @@ namespace FenraTo.MainReport.StatutoryReports
                 {
                     IsLoading = true;
 
-                    mClient = AppControls.ServiceFactory.CreateQuanevoDataClient();
+                    mClient = ServiceFactory.CreateQuanevoDataClient();
                     // The handler runs on completion of the async call. Result slot 0 holds the
                     // exchange list and slot 1 holds the full book-type list, so both slots must
                     // be present in that order.
@@ -432,7 +432,7 @@ namespace FenraTo.MainReport.StatutoryReports
                         // The lists are filled only when ErrorHandle accepts the error and the
                         // payload unpacks. On any failure the old lists stay as they were and
                         // IsLoading has already been set back to false.
-                        if (AppControls.DeCompressor.ErrorHandle(eX.Error) && DeCompressor.Execute<List<ListContainer>>(eX.Result, eX.Error, out lstOut))
+                        if (DeCompressor.ErrorHandle(eX.Error) && DeCompressor.Execute<List<ListContainer>>(eX.Result, eX.Error, out lstOut))
                         {
                             ccboExchange.ItemsSource = DeCompressor.Execute<List<getExchangemaster>>(lstOut[0].ListItem);
                             ccboExchange.DisplayMember = "CODE";

@@ -255,9 +255,7 @@ namespace FenraTo.MainReport.StatutoryReports
             // not handled twice.
             loWebSrv.GetfirmBehaviourCompleted -= new EventHandler<GetfirmBehaviourCompletedEventArgs>(loWebSrv_GetfirmBehaviourCompleted);
             List<FirmBehaviour> loVE = null;
-            // The firm behaviour reply arrives compressed (isAlreadyDecompressed false), whereas
-            // the journal register reply below is already decompressed.
-            if (DeCompressor.ErrorHandle(e.Error, "", null) && DeCompressor.Execute(e.Result, out loVE, isAlreadyDecompressed: false))
+            if (DeCompressor.ErrorHandle(e.Error, "", null) && DeCompressor.Execute(e.Result, out loVE))
             {
                 // Only the first row's nGlobalproductcharge is used. A null or empty reply leaves
                 // the value at 0.
@@ -276,7 +274,7 @@ namespace FenraTo.MainReport.StatutoryReports
             this.IsLoading = false;
 
             List<ListContainer> ListCont = null;
-            if (DeCompressor.ErrorHandle(e.Error, "", null) && DeCompressor.Execute(e.Result, out ListCont, isAlreadyDecompressed: true))
+            if (DeCompressor.ErrorHandle(e.Error, "", null) && DeCompressor.Execute(e.Result, out ListCont))
             {
                 // ListCont is read by fixed position: 0 branches, 3 zones, 4 regions, 6 states.
                 // The server must keep this order and return at least seven entries, or the
