@@ -505,6 +505,7 @@ namespace FenraTo.MainReport
         }
         #endregion
         #region DematFinacial
+        private List<EmailLogGrid> pdz;
         /// <summary>
         /// Dematlist is an alias over the pdz field. Setting it replaces that list and does not
         /// copy it.

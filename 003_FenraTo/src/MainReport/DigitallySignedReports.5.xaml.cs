@@ -113,6 +113,7 @@ namespace FenraTo.MainReport
 
         #region Property
 
+        private List<EmailLogGrid> pea;
         /// <summary>
         /// Backing field pea holds the filtered client-bill rows; status updates from the server
         /// are matched against this list.
@@ -361,6 +362,7 @@ namespace FenraTo.MainReport
         #endregion
 
         #region Property
+        private List<EmailLogGrid> peb;
         private List<EmailLogGrid> mlistDematHoldings
         {
             get { return peb; }
@@ -494,6 +496,7 @@ namespace FenraTo.MainReport
        
 
         #region property
+        private List<EmailLogGrid> pec;
         private List<EmailLogGrid> InitialMrginexportlist
         {
             get { return pec; }

@@ -115,7 +115,7 @@ namespace FenraTo.MainReport
                     dwnldEng.DownloadFileCompleted += new DownloadEngine.DownloadCompleted(dwnldEng_DownloadFileCompleted);
                     var File_Name = e.Result.ZipName;
                     SaveFileDialog tlFileDialog = new SaveFileDialog() { FileName = File_Name };
-                    bool? tlDialogResult = tlFileDialog.ShowDialog() == DialogResult.OK;
+                    bool? tlDialogResult = tlFileDialog.ShowDialog();
                     if (tlDialogResult == true)
                     {
                         dwnldEng.fileStream = tlFileDialog.OpenFile();
@@ -146,6 +146,7 @@ namespace FenraTo.MainReport
 
         //Form10DB
         #region Form10DB
+        private List<EmailLogGrid> ped;
         private List<EmailLogGrid> mlistForm10DB { get { return ped; } set { ped = value; } }
 
         private void Form10DB(object _formdbmultidata)

@@ -19,6 +19,8 @@ namespace FenraTo.MainReport
     public partial class SMSDetailReport : AppControls.BaseControl, AppControls.IBaseControl
     {
         #region Variable Declaration
+        // Output codes PrintFactory.PrintData takes: 1 prints, 2 saves the file, 4 shows the DOS preview.
+        private static class PrintMode { internal const int Print = 1, File = 2, DosPrint = 4; }
         private DevExpress.Xpf.Editors.CheckEdit chkentirebranch, chkEntireClients, chkentiremsg, chkentireZone, chkentireRegion, chkentireFirm;
         public event EventHandler UDSClickEvent,OkClickEvent;
         private MainReportProxy.MainReportsServiceClient _Proxy = null;
@@ -615,7 +617,7 @@ namespace FenraTo.MainReport
             usrBillPrintOption = null;
             // Maps the chosen output index to a label; an index outside the four known values
             // yields an empty string, which is still non-null and passes the check below.
-            _PrintOptionsSC.PrintOption = _PrintOptionsSC.OutputIndex == (int)PrintEnum.Printer ? "Printer" : _PrintOptionsSC.OutputIndex == (int)PrintEnum.File ? "File" : _PrintOptionsSC.OutputIndex == (int)PrintEnum.WindowPreview ? "Window Preview" : _PrintOptionsSC.OutputIndex == (int)PrintEnum.DosPreview ? "Dos Preview" : "";
+            _PrintOptionsSC.PrintOption = _PrintOptionsSC.OutputIndex == (int)PrintOutputSC.Printer ? "Printer" : _PrintOptionsSC.OutputIndex == (int)PrintOutputSC.File ? "File" : _PrintOptionsSC.OutputIndex == (int)PrintOutputSC.WindowPreview ? "Window Preview" : _PrintOptionsSC.OutputIndex == (int)PrintOutputSC.DosPreview ? "Dos Preview" : "";
             this.vmodSMSDetailReportparam.OptOption = _PrintOptionsSC.OutputIndex;
             this.vmodSMSDetailReportparam.cFileName = _PrintOptionsSC.cFileName;
 

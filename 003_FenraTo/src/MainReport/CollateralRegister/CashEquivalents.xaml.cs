@@ -14,6 +14,7 @@ using System.Windows.Controls;
 using System.Reflection;
 using System.Windows.Input;
 using FenraTo.AddonProxy;
+using DevExpress.Xpf.Editors.Settings;
 
 namespace FenraTo.MainReport.CollateralRegister
 {

@@ -211,9 +211,9 @@ namespace FenraTo.MainReport.ContractNote
                 grdSebimtfBreak.ShowLoadingPanel = true;
                 // Each of the three dates is checked against the company's start and end dates
                 // before the request parameters are read.
-                Helper.DateCheck(dtCurrFrm, this.CurrentCompany.Startdate, this.CurrentCompany.Enddate, dtCurrFrm);
-                Helper.DateCheck(dtCurrTo, this.CurrentCompany.Startdate, this.CurrentCompany.Enddate, dtCurrTo);
-                Helper.DateCheck(dtPrvFrm, this.CurrentCompany.Startdate, this.CurrentCompany.Enddate, dtPrvFrm);
+                Helper.DateCheck(dtCurrFrm, CurrentCompany.Startdate, CurrentCompany.Enddate, dtCurrFrm);
+                Helper.DateCheck(dtCurrTo, CurrentCompany.Startdate, CurrentCompany.Enddate, dtCurrTo);
+                Helper.DateCheck(dtPrvFrm, CurrentCompany.Startdate, CurrentCompany.Enddate, dtPrvFrm);
                
                 mClient.SebimtfctrlCompleted += new EventHandler<SebimtfctrlCompletedEventArgs>(mClient_SebimtfctrlCompleted);
                 mClient.SebimtfctrlAsync(ContraParam());

@@ -153,12 +153,12 @@ namespace FenraTo.MainReport.ContractNote
                         loDic.Add("cboProduct", cboProduct.Text);
                         loDic.Add("spnRiskPer", spnRiskPer.Text);
                         loDic.Add("spnRetainPer", spnRetainPer.Text);
-                        loDic.Add("chkretaintiononvar", chkretaintiononvar.ChktoString());
-                        loDic.Add("chkPledEna", chkPledEna.ChktoString());
-                        loDic.Add("chkExclStk", chkExclStk.ChktoString());
-                        loDic.Add("chkCalcSqOffTrd", chkCalcSqOffTrd.ChktoString());
-                        loDic.Add("chkExpJV", chkExpJV.ChktoString());
-                        loDic.Add("chkMTFVarFac", chkMTFVarFac.ChktoString());
+                        loDic.Add("chkretaintiononvar", Helper.ChktoString(chkretaintiononvar));
+                        loDic.Add("chkPledEna", Helper.ChktoString(chkPledEna));
+                        loDic.Add("chkExclStk", Helper.ChktoString(chkExclStk));
+                        loDic.Add("chkCalcSqOffTrd", Helper.ChktoString(chkCalcSqOffTrd));
+                        loDic.Add("chkExpJV", Helper.ChktoString(chkExpJV));
+                        loDic.Add("chkMTFVarFac", Helper.ChktoString(chkMTFVarFac));
                         loDic.Add("spnAddPer", spnAddPer.Text);
                     }
                     // The whole dictionary is serialized into one string and saved under the
@@ -175,10 +175,10 @@ namespace FenraTo.MainReport.ContractNote
                     {
                         loDic.Add("cboBuyin", cboBuyin.Text);
                         loDic.Add("ntxtMarkup", ntxtMarkup.Text);
-                        loDic.Add("chkAppltStand", chkAppltStand.ChktoString());
-                        loDic.Add("chkStockExch", chkStockExch.ChktoString());
-                        loDic.Add("chkInclShort", chkInclShort.ChktoString());
-                        loDic.Add("chkAtleastAvg", chkAtleastAvg.ChktoString());
+                        loDic.Add("chkAppltStand", Helper.ChktoString(chkAppltStand));
+                        loDic.Add("chkStockExch", Helper.ChktoString(chkStockExch));
+                        loDic.Add("chkInclShort", Helper.ChktoString(chkInclShort));
+                        loDic.Add("chkAtleastAvg", Helper.ChktoString(chkAtleastAvg));
                     }
                     var gencode = ServerSerialization.Client.Serialize(loDic);
                     CommonAsyncMethods objMethodsC = new CommonAsyncMethods();

@@ -27,7 +27,7 @@ namespace FenraTo.MainReport.DelayedPaymentCharges
 
       Uploader UploadVar = null;
       MainReportsServiceClient loWebSrv = null;
-      OpenFileDialog objDialog = null;
+      Microsoft.Win32.OpenFileDialog objDialog = null;
       SaveFileDialog objSFD = null;
 
       private App app = (App)Application.Current;

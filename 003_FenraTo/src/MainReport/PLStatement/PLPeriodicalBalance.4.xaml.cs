@@ -129,7 +129,7 @@ namespace FenraTo.MainReport.PLStatement
                 sRepWndTrialBlScr = new TrialBalance("TrialBalan1914", "PeriodicBlZoom", lcAccountCode, PreFinancialYear, null);
                 sRepWndTrialBlScr.chkBal.IsChecked = true;
                 sRepWndTrialBlScr.chkBal.IsEnabled = false;
-                ((DevExpress.Xpf.Editors.CheckEdit)(sRepWndTrialBlScr.lblBal)).Label = "Breakup Group Details";
+                sRepWndTrialBlScr.lblBal.Label = "Breakup Group Details";
 
                 sRepWndTrialBlScr.cdZone.Visibility = System.Windows.Visibility.Visible;
                 sRepWndTrialBlScr.cdZone.Text = cbcZone.DisplayText;

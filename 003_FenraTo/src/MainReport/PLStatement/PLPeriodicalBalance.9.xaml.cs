@@ -476,7 +476,7 @@ namespace FenraTo.MainReport.PLStatement
                 {
                     // Clears the stored header text before the comparison headers are rebuilt.
                     lcFieldHeader ="";
-                    lcLastFinYear = (Convert.ToDouble((string.IsNullOrWhiteSpace(this.PreFinancialYear) ? base.CurrentCompany.FinancialYear : this.PreFinancialYear).Substring(0, (string.IsNullOrWhiteSpace(this.PreFinancialYear) ? base.CurrentCompany.FinancialYear : this.PreFinancialYear).IndexOf("-"))) - 1.0).ToString() + "-" + (Convert.ToDouble((string.IsNullOrWhiteSpace(this.PreFinancialYear) ? base.CurrentCompany.FinancialYear : this.PreFinancialYear).Substring((string.IsNullOrWhiteSpace(this.PreFinancialYear) ? base.CurrentCompany.FinancialYear : this.PreFinancialYear).IndexOf("-") + 1)) - 1.0).ToString();
+                    lcLastFinYear = (Convert.ToDouble((string.IsNullOrWhiteSpace(this.PreFinancialYear) ? CurrentCompany.FinancialYear : this.PreFinancialYear).Substring(0, (string.IsNullOrWhiteSpace(this.PreFinancialYear) ? CurrentCompany.FinancialYear : this.PreFinancialYear).IndexOf("-"))) - 1.0).ToString() + "-" + (Convert.ToDouble((string.IsNullOrWhiteSpace(this.PreFinancialYear) ? CurrentCompany.FinancialYear : this.PreFinancialYear).Substring((string.IsNullOrWhiteSpace(this.PreFinancialYear) ? CurrentCompany.FinancialYear : this.PreFinancialYear).IndexOf("-") + 1)) - 1.0).ToString();
                     // Columns 2 and 3 carry the chosen year and columns 4 and 5 the year before.
                     // This assumes the grid already holds at least six columns in that order.
                     grConPBalance.Columns[2].Header = PreFinancialYear + " Net Figure";

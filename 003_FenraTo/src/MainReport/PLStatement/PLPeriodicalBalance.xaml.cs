@@ -39,7 +39,7 @@ namespace FenraTo.MainReport.PLStatement
         List<GetZonalMaster> _ZonalMaster = null;
         List<getExchangemaster> _ExchCode = null;
         List<tblld> Ecode = new List<tblld>();  
-        readonly List<tbllds> lstShortcutInfo = new List<tbllds>();  
+        List<tbllds> lstShortcutInfo = new List<tbllds>();  
 
         List<ListContainer> mList = null;
         FenraTo.MainReports.FinanceScreen sRepWndFinScr = null; 
