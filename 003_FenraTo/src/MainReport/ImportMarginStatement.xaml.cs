@@ -1273,7 +1273,7 @@ namespace FenraTo.MainReport
                                 ErrorWindow.Result lResult = MessageHelper.Show("Data Exported Successfully", "Export Completed", MsgBoxBtnType.BtnOK);
                                 // The file is opened only when the message box returns Open.
                                 if (lResult == ErrorWindow.Result.Open)
-                                    FenraTo.Common.DeCompressor.UnZipFileOpen(dialog.FileName);
+                                    DeCompressor.UnZipFileOpen(dialog.FileName);
                             }
                         }
                     };

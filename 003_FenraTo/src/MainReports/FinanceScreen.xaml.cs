@@ -249,6 +249,15 @@ namespace FenraTo.MainReports
         }
 
         /// <summary>
+        /// The dashboard's statement of one account: built as the zoomed view, whose filters exist
+        /// at once, and marked as a dashboard screen.
+        /// </summary>
+        public FinanceScreen(bool isFilterScreen) : this(isFilterScreen, null)
+        {
+            IsDashBoard = isFilterScreen;
+        }
+
+        /// <summary>
         /// The first account whose code matches supplies the To, Cc and Bcc addresses. If no
         /// account matches, the addresses stay unset and the user fills them in the dialog.
         /// _listAccounts must be loaded before this is called, or the Where call throws.

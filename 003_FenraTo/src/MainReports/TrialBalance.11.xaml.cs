@@ -441,7 +441,7 @@ namespace FenraTo.MainReports
         {
             // When the status row is hidden, the sort combo is the last field, so leaving it moves
             // focus to OK and highlights it orange.
-            if (lblStatus.IsVisible() == false)
+            if (lblStatus.IsVisible == false)
             {
                 this.Dispatcher.BeginInvoke(() =>
                 {
@@ -455,7 +455,7 @@ namespace FenraTo.MainReports
         {
             // Together with cbcReport_LostFocus this makes focus cycle from OK back to the output
             // combo, and it clears the highlight.
-            if (lblStatus.IsVisible() == false)
+            if (lblStatus.IsVisible == false)
             {
                 this.Dispatcher.BeginInvoke(() =>
                 {
