@@ -376,10 +376,10 @@ int tnLatestcircular,
                 {
                     _ReportStatuspass.Add(new Model.ReportStatus
                     {
-                        TransDate = tdEnddate,
+                        TransDate = dailydt,
                         Exchange = "NSE,NMCE",
-                        TransFrom = tdTodaydate,
-                        TransTo = tdTodaydate,
+                        TransFrom = dailydt,
+                        TransTo = dailydt,
                         AccountCode = null,
                         Content = null,
                         EmailSubject = null,
@@ -679,7 +679,7 @@ int tnLatestcircular,
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out listserver, true, "", ""))
             {
                 DuplexExpStatus2 = new DuplexExportStatus();
-                lstclientdetailsnew = DeCompressor.Execute(listserver[0].ListItem, "");
+                lstclientdetailsnew = DeCompressor.Execute<List<Model.getContractClientMaster>>(listserver[0].ListItem, "");
                 // derivaties contract
                 base.AddTabItem(DuplexExpStatus2, "Daily Contract Status-Derivative");
                 InitialiseChartGrid(lstclientdetailsnew, "Derivaties");
