@@ -15,6 +15,7 @@ using System.Net.NetworkInformation;
 using DevExpress.Xpf.Editors;
 using DevExpress.XtraPrinting;
 using Model;
+using FenraTo.Web.Reports;
 namespace FenraTo.QuanevoData.ClientwiseDetails
 {
     public partial class Turnoverdetails

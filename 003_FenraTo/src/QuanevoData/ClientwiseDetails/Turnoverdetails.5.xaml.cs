@@ -54,6 +54,13 @@ namespace FenraTo.QuanevoData.ClientwiseDetails {
         }
         
         
+        /// <summary>
+        /// Titles the browse window; its rows come from the browse call below.
+        /// </summary>
+        private void GridBrowseWindow() {
+            mBROWGenrater.SearchTitle = string.Format("{0} - Browse Window", this.TitleHint);
+        }
+
         private void BrowseClick() {
             // A new SearchBox and a new service client are made on every browse. The completed
             // handler is attached to this fresh client, so it does not pile up across clicks.

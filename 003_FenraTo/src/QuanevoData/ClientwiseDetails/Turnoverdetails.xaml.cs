@@ -12,6 +12,7 @@ using System.Collections.Generic;
 using System.Globalization;
 using System.Windows;
 using System.Windows.Controls;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails
 {

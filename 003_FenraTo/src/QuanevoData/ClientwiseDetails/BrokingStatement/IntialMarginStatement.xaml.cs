@@ -648,7 +648,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.BrokingStatement
                         File.Move(bllBase.getDownloadPath() + fileBack.ZipName.Replace(".xml", ".zip"), rpt);
                     }
 
-                    var _report = new SolvoRa.Report.Report.QueryData.BrokingStatement.initialMarginRpt();
+                    var _report = new FenraTo.Web.Reports.QueryData.BrokingStatement.initialMarginRpt();
                     _report.Parameters["CFile"].Value = rpt;
                     _report.Parameters["DtTran"].Value = dtTrnDate.DateTime.ToString("dd/MM/yyyy");
                     _report.Parameters["PageSkip"].Value = ReportClientDematConf.chkPageSkip.IsChecked.GetValueOrDefault() ? "1" : "0";

@@ -18,6 +18,7 @@ using System.Linq;
 using System.Reflection;
 using System.Windows;
 using System.Windows.Controls;
+using FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
 {

@@ -23,6 +23,7 @@ using Xceed.Wpf.Toolkit;
 using FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss;
 using FenraTo.QuanevoData.ClientwiseDetails.Transactions;
 using FenraTo.QuanevoData.ClientwiseDetails;
+using FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
 {

@@ -12,6 +12,7 @@ using System.Reflection;
 using System.Linq;
 using System.Globalization;
 using DevExpress.Xpf.Editors;
+using FenraTo.Web.Reports.QueryData.ClientwiseDetails.BrokingStatement;
 
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss

@@ -623,7 +623,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
 
                 // The report is built even when no file name came back. In that case FileName is
                 // set to an empty or blank value.
-                SolvoRa.Report.Report.QueryData.ClientwiseDetails.GlobalReports.UltimateStatusDeliveryRpt Rptobj = new SolvoRa.Report.Report.QueryData.ClientwiseDetails.GlobalReports.UltimateStatusDeliveryRpt();
+                FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports.UltimateStatusDeliveryRpt Rptobj = new FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports.UltimateStatusDeliveryRpt();
 
                 Rptobj.Parameters["TelnoFen"].Value = CurrentCompany.Telnofen;
                 Rptobj.Parameters["FinYear"].Value = CurrentCompany.FinancialYear;

@@ -7,6 +7,7 @@ using DevExpress.Xpf.RichEdit;
 using System;
 using System.Windows;
 using System.Windows.Interop;
+using FenraTo.Web.Reports.QueryData.ClientwiseDetails.NotionalProfitLoss;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
 {
@@ -85,7 +86,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                         System.IO.File.Move(bllBase.getDownloadPath() + _objClszip.ZipName.Replace(".xml", ".zip"), bllBase.getDownloadPath() + zipFileDownloadedName);
                     }
 
-                    SolvoRa.Report.Report.QueryData.ClientwiseDetails.SpanMarginReport myReport = new SolvoRa.Report.Report.QueryData.ClientwiseDetails.SpanMarginReport();
+                    FenraTo.Web.Reports.QueryData.ClientwiseDetails.SpanMarginReport myReport = new FenraTo.Web.Reports.QueryData.ClientwiseDetails.SpanMarginReport();
                     myReport.Parameters["TelnoFen"].Value = CurrentCompany.Telnofen;
                     myReport.Parameters["FinYear"].Value = CurrentCompany.FinancialYear;
                     myReport.Parameters["Address1"].Value = CurrentCompany.address1.Trim();

@@ -64,11 +64,11 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                     // "Details". That report gets no company, date or criteria parameters.
                     if (_objDelSharesDematCriteria.FormType == FormTypeName.DateWise && _objDelSharesDematCriteria.tcReporttype.Equals("Details"))
                     {
-                        objDelSharesDemat = new SolvoRa.Report.Report.QueryData.ClientwiseDetails.DelSharesDemat.RptDelShareDetails();
+                        objDelSharesDemat = new FenraTo.Web.Reports.QueryData.ClientwiseDetails.DelSharesDemat.RptDelShareDetails();
                     }
                     else
                     {
-                        objDelSharesDemat = new SolvoRa.Report.Report.QueryData.ClientwiseDetails.DelSharesDemat.RptDelSharesDemat();
+                        objDelSharesDemat = new FenraTo.Web.Reports.QueryData.ClientwiseDetails.DelSharesDemat.RptDelSharesDemat();
                         objDelSharesDemat.Parameters["TelnoFen"].Value = CurrentCompany.Telnofen;
                         objDelSharesDemat.Parameters["FinYear"].Value = CurrentCompany.FinancialYear;
                         objDelSharesDemat.Parameters["Address1"].Value = CurrentCompany.address1.Trim();

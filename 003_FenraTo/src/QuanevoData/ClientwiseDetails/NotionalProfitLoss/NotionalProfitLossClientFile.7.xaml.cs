@@ -49,7 +49,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                     // ".zip" replaced by ".txt", for example "DP123.zip" becomes "DP123.txt".
                     string fileName = e.Result.ZipName.Replace(".zip", ".txt");
 
-                    SolvoRa.Report.Report.QueryData.ClientwiseDetails.RPTDeliveryPosition objRpt = new SolvoRa.Report.Report.QueryData.ClientwiseDetails.RPTDeliveryPosition();
+                    FenraTo.Web.Reports.QueryData.ClientwiseDetails.RPTDeliveryPosition objRpt = new FenraTo.Web.Reports.QueryData.ClientwiseDetails.RPTDeliveryPosition();
                     objRpt.Parameters["TelnoFen"].Value = CurrentCompany.Telnofen;
                     objRpt.Parameters["FinYear"].Value = CurrentCompany.FinancialYear;
                     objRpt.Parameters["Address1"].Value = CurrentCompany.address1.Trim();
@@ -111,7 +111,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                         // example when the same report is run twice.
                         File.Move(bllBase.getDownloadPath() + s8.ZipName.Replace(".xml", ".zip"), bllBase.getDownloadPath() + Filename);
                     }
-                    SolvoRa.Report.QueryData.ClientwiseDetails.RunningBalanceRpt objRpt = new SolvoRa.Report.QueryData.ClientwiseDetails.RunningBalanceRpt();
+                    FenraTo.Web.Reports.QueryData.ClientwiseDetails.RunningBalanceRpt objRpt = new FenraTo.Web.Reports.QueryData.ClientwiseDetails.RunningBalanceRpt();
                     objRpt.Parameters["TelnoFen"].Value = CurrentCompany.Telnofen;
                     // Only this report checks whether FinancialYear exists before setting it; the
                     // other parameters are assumed to exist and throw if missing.

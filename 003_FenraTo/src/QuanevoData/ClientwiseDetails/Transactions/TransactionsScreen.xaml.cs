@@ -18,6 +18,7 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Threading;
 using DevExpress.Xpf.Grid;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.Transactions
 {

@@ -13,6 +13,7 @@ using System.Windows.Threading;
 using FenraTo.ReportDataProxy;
 using Microsoft.CSharp.RuntimeBinder;
 using Model;
+using FenraTo.Web.Reports.Master.CompanyMaster;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandingPos
 {

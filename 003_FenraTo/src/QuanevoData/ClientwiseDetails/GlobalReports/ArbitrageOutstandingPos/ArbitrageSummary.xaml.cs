@@ -74,6 +74,7 @@ using Line = System.Windows.Shapes.Line;
 using DevExpress.Data;
 
 using FenraTo.AddonProxy;
+using FenraTo.Web.Reports;
 
 #endregion
 

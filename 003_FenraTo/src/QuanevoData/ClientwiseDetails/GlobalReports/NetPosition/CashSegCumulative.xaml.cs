@@ -412,6 +412,21 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
             }
         }
 
+        /// <summary>
+        /// The job parameters the scheduler appends to its AutoScheduler query when this window
+        /// closes, "~"-separated in the order SttAnnexurePrintout.WinClose gives them: entire-exchange
+        /// flag, exchange, entire-booktype flag, book type, settlement from and to, the two dates,
+        /// then a 0 and five single spaces.
+        /// </summary>
+        public string WinClose()
+        {
+            if (objClientListCriteria == null) objClientListCriteria = new CashSegmentClientEntitySC();
+            SelectionCriteria(OptionType);
+            return tnEntireExchange + "~" + (tnEntireExchange == 1 ? "" : cbcExchange.Text) + "~" + tnBookType + "~" + tcBookType + "~"
+                + lnSettlementfrom + "~" + lnSettlementto + "~" + Helper.year4Dig(ddpFromDate.DisplayText) + "~" + Helper.year4Dig(ddpToDate.DisplayText)
+                + "~" + 0 + "~" + " " + "~" + " " + "~" + " " + "~" + " " + "~" + " ";
+        }
+
         #endregion
 
         public string GetTitle()

@@ -15,6 +15,7 @@ using System.Reflection;
 using System.Windows.Controls;
 using ClientModel = Model;
 using System.IO;
+using FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports.NetPosition;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 {

@@ -13,6 +13,7 @@ using FenraTo.LDErrorWriter;
 using System.Windows.Markup;
 using FenraTo.QueryDataProxy;
 using FenraTo.ReportDataProxy;
+using FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports.NetPosition;
 
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition

@@ -31,7 +31,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                     {
                         DeCompressor.UnZipFile(e.Result, ".txt", false);
 
-                        SolvoRa.Report.Report.QueryData.ClientwiseDetails.RPTBillSummary lcReport = new SolvoRa.Report.Report.QueryData.ClientwiseDetails.RPTBillSummary();
+                        FenraTo.Web.Reports.QueryData.ClientwiseDetails.RPTBillSummary lcReport = new FenraTo.Web.Reports.QueryData.ClientwiseDetails.RPTBillSummary();
                         lcReport.Parameters["TelnoFen"].Value = CurrentCompany.Telnofen;
                         lcReport.Parameters["FinYear"].Value = CurrentCompany.FinancialYear;
                         lcReport.Parameters["Address1"].Value = CurrentCompany.address1.Trim();

@@ -84,7 +84,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                         if (OptionType.Equals("glnocade1338") || OptionType.Equals("scnofo2485"))
                             RptClientDeliSpecValCashSegRpt = new FenraTo.Web.Reports.DervSegCostBase();
                         else if (OptionType.Equals("alcader1375"))
-                            RptClientDeliSpecValCashSegRpt = new FenraTo.Report.QueryData.ClientwiseDetails.GlobalReports.NetPosition.CashSegmentDetail();
+                            RptClientDeliSpecValCashSegRpt = new FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports.NetPosition.CashSegmentDetail();
                         else if (OptionType.Equals("alcader253"))
                             RptClientDeliSpecValCashSegRpt = new FenraTo.Web.Reports.ClientDeliSpecValCashSegRpt();
                         else if (OptionType.Equals("alcader251") && cboReportFormat.Text.Trim() == "B")

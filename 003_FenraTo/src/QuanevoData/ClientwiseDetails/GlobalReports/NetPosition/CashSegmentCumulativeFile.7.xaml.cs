@@ -10,6 +10,7 @@ using System.Reflection;
 
 using Model;
 using DevExpress.Xpf.Printing;
+using FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports.NetPosition;
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 {
     public partial class CashSegmentCumulativeFile : BaseDXWindow

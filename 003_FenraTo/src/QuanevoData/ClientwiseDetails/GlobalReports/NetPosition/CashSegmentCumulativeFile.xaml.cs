@@ -14,6 +14,7 @@ using FenraTo.LDErrorWriter;
 using AppControls;
 using FenraTo.QuanevoData;
 using FenraTo.QuanevoData.ClientwiseDetails.GlobalReports;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 {

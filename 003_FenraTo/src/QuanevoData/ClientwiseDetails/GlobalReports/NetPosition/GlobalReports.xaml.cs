@@ -37,8 +37,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
             // Held as dynamic so any of the report classes below can be assigned and its
             // Parameters collection reached by name; a parameter name the chosen report lacks
             // fails only at run time.
-            dynamic a = new FenraTo.Report.QueryData.ClientwiseDetails.GlobalReports.NetPosition.CashSegmentCostBasis();
-            lcReportName = "FenraTo.Report.QueryData.ClientwiseDetails.GlobalReports.NetPosition.CashSegmentCostBasis";
+            dynamic a = new FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports.NetPosition.CashSegmentCostBasis();
+            lcReportName = "FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports.NetPosition.CashSegmentCostBasis";
             if (OptionType == "ShortTermL2559")
             {
                 a = new FenraTo.Web.Reports.ShortLongTermCapitalGains();
@@ -56,8 +56,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
             }
             else if (OptionType == "PersonalAd2566")
             {
-                a = new FenraTo.Report.QueryData.ClientwiseDetails.GlobalReports.NetPosition.PortfolioPositionRpt();
-                lcReportName = "FenraTo.Report.QueryData.ClientwiseDetails.GlobalReports.NetPosition.PortfolioPositionRpt";
+                a = new FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports.NetPosition.PortfolioPositionRpt();
+                lcReportName = "FenraTo.Web.Reports.QueryData.ClientwiseDetails.GlobalReports.NetPosition.PortfolioPositionRpt";
                 lcReportHeading = "Portfolio Position -";
             }
             // A null code list becomes an empty array, so the Count() checks below see zero and
