@@ -14,6 +14,8 @@ using System.ServiceModel;
 using System.Net.NetworkInformation;
 using DevExpress.Xpf.Editors;
 using DevExpress.XtraPrinting;
+using Model;
+using FenraTo.Web.Reports;
 namespace FenraTo.QuanevoData.ClientwiseDetails
 {
     public partial class Turnoverdetails

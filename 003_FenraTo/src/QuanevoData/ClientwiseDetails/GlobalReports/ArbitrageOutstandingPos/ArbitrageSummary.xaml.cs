@@ -74,6 +74,7 @@ using Line = System.Windows.Shapes.Line;
 using DevExpress.Data;
 
 using FenraTo.AddonProxy;
+using FenraTo.Web.Reports;
 
 #endregion
 
@@ -160,7 +161,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
             {
 
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
 
@@ -271,7 +272,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 EnableDisable(true);
 
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
 
@@ -291,7 +292,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
             {
 
-                mWindowRep.getDosArbitrageSmryCompleted -= new EventHandler<getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
+                mWindowRep.getDosArbitrageSmryCompleted -= new EventHandler<FenraTo.ReportDataProxy.getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
 
                 IsLoading = false;
 
@@ -386,7 +387,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
                 // it runs once the current handler has finished.
                 this.Dispatcher.BeginInvoke(new Action(() => { dtxtStartDate.Focus(); }));
 
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
 
@@ -404,7 +405,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 IsLoading = false;
 
-                loWebSrv.getDosArbitrageSmryCompleted -= new EventHandler<getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
+                loWebSrv.getDosArbitrageSmryCompleted -= new EventHandler<FenraTo.QueryDataProxy.getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
 
                 if (e.Result != null)
 
@@ -464,7 +465,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
 
 
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
 
@@ -716,7 +717,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 loWebSrv = ServiceFactory.CreateQuanevoDataClient();
 
-                loWebSrv.getDosArbitrageSmryCompleted += new EventHandler<getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
+                loWebSrv.getDosArbitrageSmryCompleted += new EventHandler<FenraTo.QueryDataProxy.getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
 
                 // The dates sent are those captured by the last Refresh, not the current editor
                 // values, so a print after editing dates without refreshing uses the older dates.
@@ -730,7 +731,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 mWindowRep = ServiceFactory.CreateMyReportsClient();
 
-                mWindowRep.getDosArbitrageSmryCompleted += new EventHandler<getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
+                mWindowRep.getDosArbitrageSmryCompleted += new EventHandler<FenraTo.ReportDataProxy.getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
 
                 mWindowRep.getDosArbitrageSmryAsync(tdStartdate, tdEnddate, tdMarketdate, tdProStartdate, tdProEnddate, tdProMarketDate, iServiceIndex, _PrintOptionsSC.OutputIndex, ioutputPutFormat, _PrintOptionsSC.cFileName, cUploadPath);
 
@@ -837,7 +838,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 IsLoading = false;
 
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
             }
 
@@ -963,7 +964,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 {
 
-                    LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                    LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
                 }
 
@@ -1049,7 +1050,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 loWebSrv.getArbitrageSummaryCompleted -= new EventHandler<getArbitrageSummaryCompletedEventArgs>(loWebSrv_getArbitrageSummaryCompleted);
 
-                loWebSrv.getDosArbitrageSmryCompleted -= new EventHandler<getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
+                loWebSrv.getDosArbitrageSmryCompleted -= new EventHandler<FenraTo.QueryDataProxy.getDosArbitrageSmryCompletedEventArgs>(loWebSrv_getDosArbitrageSmryCompleted);
 
                 loWebSrv = null;
 
@@ -1061,7 +1062,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
                 mWindowRep.Abort();
 
-                mWindowRep.getDosArbitrageSmryCompleted -= new EventHandler<getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
+                mWindowRep.getDosArbitrageSmryCompleted -= new EventHandler<FenraTo.ReportDataProxy.getDosArbitrageSmryCompletedEventArgs>(mWindowRep_getDosArbitrageSmryCompleted);
 
                 mWindowRep = null;
 
