@@ -19,6 +19,7 @@ using DevExpress.Xpf.Core;
 using System.Reflection;
 using System.Data;
 using DevExpress.Data;
+using FenraTo.Web.Reports;
 namespace FenraTo.QuanevoData
 {
     /// <summary>

@@ -868,7 +868,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
                 _GridLists.Add(gridExchBook);
                 if (mOptionHistory == null)
                     mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-                mOptionHistory.OptionHistoryAsync("DayToDay", "Demat Stock Transfer-  Auto Booktype Transfer - Excel clicked for Transaction Date " + objBrokTallyCriteria.TransactionDate.ToString("dd/MM/yyyy"), (short)SolvoRa.DEMATE.StockTransfer);
+                mOptionHistory.OptionHistoryAsync("DayToDay", "Demat Stock Transfer-  Auto Booktype Transfer - Excel clicked for Transaction Date " + objBrokTallyCriteria.TransactionDate.ToString("dd/MM/yyyy"), (short)FenraTo.DEMATE.StockTransfer);
                 string _Result = TalteTra.ExportToExcel.ExportDataGrids(_GridLists, "AutoBookTypeTransfer", _GridCaptionLists, strReoprtHeader, CurrentCompany.Telnofen,"Description","Cyan",AppResources.XLVersion,0);
                 if (!string.IsNullOrWhiteSpace(_Result))
                     MessageHelper.Show(_Result, "Export Done", "");
@@ -905,7 +905,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
                 }
                 if (mOptionHistory == null)
                     mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-                mOptionHistory.OptionHistoryAsync("QuanevoData", "Brokerage Tally - Excel for Branch Code " + (objBrokTallyCriteria.EntireBranch == true ? "Entire Branch" : cboBranchcode.DisplayText) + ", For Transaction Date " + objBrokTallyCriteria.TransactionDate.ToString("dd/MM/yyyy"), (short)SolvoRa.Quanevo.Tallylist);
+                mOptionHistory.OptionHistoryAsync("QuanevoData", "Brokerage Tally - Excel for Branch Code " + (objBrokTallyCriteria.EntireBranch == true ? "Entire Branch" : cboBranchcode.DisplayText) + ", For Transaction Date " + objBrokTallyCriteria.TransactionDate.ToString("dd/MM/yyyy"), (short)FenraTo.Quanevo.Tallylist);
                 string _Result = TalteTra.ExportToExcel.ExportDataGrids(_GridLists, "SettleTally", _GridCaptionLists, strReoprtHeader, CurrentCompany.Telnofen,"Description","Cyan",AppResources.XLVersion,0);
             }
             catch (Exception ex)
@@ -934,7 +934,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
                 }
                 if (mOptionHistory == null)
                     mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-                mOptionHistory.OptionHistoryAsync("SystemSupport", "Import Data Files - Mutual Trades Upload Excel Clicked for Transaction Date :" + dtTransaction.DateTime.ToString("dd/MM/yyyy"), (short)SolvoRa.Support.ImportDataSupport);
+                mOptionHistory.OptionHistoryAsync("SystemSupport", "Import Data Files - Mutual Trades Upload Excel Clicked for Transaction Date :" + dtTransaction.DateTime.ToString("dd/MM/yyyy"), (short)FenraTo.Support.ImportDataSupport);
                 string _Result = TalteTra.ExportToExcel.ExportDataGrids(_GridLists, "MutualTrade", _GridCaptionLists, strReoprtHeader, CurrentCompany.Telnofen,"ScripCode|CReason","Cyan|Yellow",AppResources.XLVersion,0);
                 if (!string.IsNullOrWhiteSpace(_Result))
                     MessageHelper.Show(_Result, "Export Done Sucessfully", string.Empty);
@@ -964,7 +964,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
                 }
                 if (mOptionHistory == null)
                     mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-                mOptionHistory.OptionHistoryAsync("QuanevoData", "Settlement Wise Details - Exchange Obligation - Excel clicked for Transaction From Date " + ddpdtStart.DateTime.ToString("dd/MM/yyyy") + " To " + ddpdtEndTo.DateTime.ToString("dd/MM/yyyy"), (short)SolvoRa.Support.ImportDataSupport);
+                mOptionHistory.OptionHistoryAsync("QuanevoData", "Settlement Wise Details - Exchange Obligation - Excel clicked for Transaction From Date " + ddpdtStart.DateTime.ToString("dd/MM/yyyy") + " To " + ddpdtEndTo.DateTime.ToString("dd/MM/yyyy"), (short)FenraTo.Support.ImportDataSupport);
                 string _Result = TalteTra.ExportToExcel.ExportDataGrids(_GridLists, "ExchangeObligation", _GridCaptionLists, strReoprtHeader, CurrentCompany.Telnofen,"SCRIPCODE|SCRIPNAME|CLIENTCODE|CLIENTNAME","Yellow|Cyan|Yellow|Cyan",AppResources.XLVersion,0);
                 if (!string.IsNullOrWhiteSpace(_Result))
                     MessageHelper.Show(_Result, "Export Done Sucessfully", string.Empty);
@@ -1161,7 +1161,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
         private void PrintClick()
         {
             mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-            mOptionHistory.OptionHistoryAsync("QuanevoData", "Settlement Tally - Print for Branch Code " + (objBrokTallyCriteria.EntireBranch == true ? "Entire Branch" : cboBranchcode.DisplayText) + ", For Transaction Date " + objBrokTallyCriteria.TransactionDate.ToString("dd/MM/yyyy"), (short)SolvoRa.Quanevo.Tallylist);
+            mOptionHistory.OptionHistoryAsync("QuanevoData", "Settlement Tally - Print for Branch Code " + (objBrokTallyCriteria.EntireBranch == true ? "Entire Branch" : cboBranchcode.DisplayText) + ", For Transaction Date " + objBrokTallyCriteria.TransactionDate.ToString("dd/MM/yyyy"), (short)FenraTo.Quanevo.Tallylist);
             int _Inclcustdetails = chkIncludeCustodian.IsChecked == true ? 1 : 0;
             objShortageDeliveryFile = new ShortageDeliveryFile(this, 1, null, null, null, dtTransaction.DateTime, dtTransaction.DateTime, _Inclcustdetails);
             objShortageDeliveryFile.Title = "Settlement Tally Print";
@@ -1191,7 +1191,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
             mOptionHistory = ServiceFactory.CreateAddonServiceClient();
             int _Inclcustdetails = chkIncludeCustodian.IsChecked == true ? 1 : 0;
             ShortageDeliveryFile _SettleDetail = new ShortageDeliveryFile(this, 2, _Exchange, _Segment, _Operation, ddpdtStart.DateTime, ddpdtEndTo.DateTime, _Inclcustdetails);
-            mOptionHistory.OptionHistoryAsync("QuanevoData", "Settlement Wise Details - Exchange Obligation - Print ", (short)SolvoRa.Quanevo.SettlementDetails);
+            mOptionHistory.OptionHistoryAsync("QuanevoData", "Settlement Wise Details - Exchange Obligation - Print ", (short)FenraTo.Quanevo.SettlementDetails);
             _SettleDetail.Title = "Exchange Obligation";
             _SettleDetail._CurrActionControl = _SettleDetail.navCrud;
             _SettleDetail.ShowDialog();
@@ -1734,14 +1734,14 @@ namespace FenraTo.QuanevoData.BrokerageDetails
         {
             if (mOptionHistory == null)
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-            mOptionHistory.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+            mOptionHistory.GetRolesDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
             mOptionHistory.GetRolesDetailsAsync("IMPORTMUTUALTRADES", "", "");
         }
 
         void mOptionHistory_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
 
-            mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+            mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
             if (e.Error != null)
                 MessageHelper.Show(e.Error);
             else if (e.Result != null && e.Result.Count > 0)
@@ -2776,7 +2776,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
             if (mOptionHistory != null)
             {
                 mOptionHistory.Abort();
-                mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+                mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
                 mOptionHistory = null;
             }
             if (objQuanevo != null)

@@ -21,6 +21,7 @@ using FenraTo.ReportDataProxy;
 using Model;
 using FenraTo.QueryData.BrokerageDetails;
 using FenraTo.AddonProxy;
+using FenraTo.Web.Reports;
 #endregion
 
 namespace FenraTo.QuanevoData.BrokerageDetails
@@ -156,7 +157,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
 				lyDateCri.Margin = new Thickness(2, 2, 0, 0);
 				ActControl.ShowExport = true;
 				ActControl.ShowSplit = true;
-				ActControl.EnableButton(ButtonType.LoadReport, false);
+				ActControl.EnableButton(AppControls.ButtonType.LoadReport, false);
 			}
 
 			mysearch.lnEntireExchange = 1;
@@ -528,9 +529,9 @@ namespace FenraTo.QuanevoData.BrokerageDetails
 					// and JV Income. The reply enables it again whenever the tab text contains
 					// Client Details.
 					if (tabString.Contains("Client Details") && tabString.Contains("JV Income"))
-						ActControl.EnableButton(ButtonType.LoadReport, true);
+						ActControl.EnableButton(AppControls.ButtonType.LoadReport, true);
 					else
-						ActControl.EnableButton(ButtonType.LoadReport, false);
+						ActControl.EnableButton(AppControls.ButtonType.LoadReport, false);
 					// The stored QR XML is cleared before the request. Until the reply arrives, a
 					// QR export sends an empty string rather than the previous run's name.
 					if (tabString.Contains("Finance_QR code"))
@@ -594,7 +595,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
 				// stored.
 				if (cboTab.Text.Contains("Client Details"))
 				{
-					ActControl.EnableButton(ButtonType.LoadReport, true);
+					ActControl.EnableButton(AppControls.ButtonType.LoadReport, true);
 					lcClientDtlXML = e.lcClientDtlXML;
 					lcJvIncomeXML = e.lcJvIncomeXML;
 				}
@@ -1493,8 +1494,8 @@ namespace FenraTo.QuanevoData.BrokerageDetails
 				// ItemsSource, so printing again keeps the list without it.
 				if (((System.Collections.IList)cboSlctOtput.cboSelectOutput.ItemsSource).Count > 0)
 				{
-					var lstRemoveScreen = new List<tblld>();
-					lstRemoveScreen = (List<tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;
+					var lstRemoveScreen = new List<Model.tblld>();
+					lstRemoveScreen = (List<Model.tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;
 					lstRemoveScreen = (from obj in lstRemoveScreen where obj.Str1 != "Screen" select obj).ToList();
 					cboSlctOtput.cboSelectOutput.ItemsSource = lstRemoveScreen;
 					lstRemoveScreen = null;

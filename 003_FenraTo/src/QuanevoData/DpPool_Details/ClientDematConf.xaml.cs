@@ -1022,7 +1022,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
                             _loReportProgressServiceClient = ServiceFactory.CreateReportProgressServiceClient();
                             var parts = cboExchange.cboExchange.Text.Split(';');
                             var exchData = chkExch.IsChecked == true ? "All " : parts.Count() <= 3 ? cboExchange.cboExchange.Text.Replace(";", ",") : parts[0] + ", " + parts[1] + ", " + parts[2] + "...";
-                            _loReportProgressServiceClient.getWindowRptdemattransCompleted += new EventHandler<getWindowRptdemattransCompletedEventArgs>(_loReportProgressServiceClient_getWindowRptdemattransCompleted);
+                            _loReportProgressServiceClient.getWindowRptdemattransCompleted += new EventHandler<FenraTo.ReportProgressDuplexProxy.getWindowRptdemattransCompletedEventArgs>(_loReportProgressServiceClient_getWindowRptdemattransCompleted);
                             _loReportProgressServiceClient.getWindowRptdemattransAsync(
                                 exchData, dtxtFrom.DateTime, dtxtTo.DateTime,
                                 (ReportClientDematConf.chkConfStatem.IsChecked) == true ? 1 : 0,
@@ -1041,7 +1041,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
         void _loReportProgressServiceClient_getWindowRptdemattransCompleted(object sender, FenraTo.ReportProgressDuplexProxy.getWindowRptdemattransCompletedEventArgs e)
         {
             _loReportProgressServiceClient.getWindowRptdemattransCompleted -=
-                new EventHandler<getWindowRptdemattransCompletedEventArgs>
+                new EventHandler<FenraTo.ReportProgressDuplexProxy.getWindowRptdemattransCompletedEventArgs>
                     (_loReportProgressServiceClient_getWindowRptdemattransCompleted);
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
@@ -1409,7 +1409,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
             if (_loReportProgressServiceClient != null)
             {
                 _loReportProgressServiceClient.Abort();
-                _loReportProgressServiceClient.getWindowRptdemattransCompleted -= new EventHandler<getWindowRptdemattransCompletedEventArgs>(_loReportProgressServiceClient_getWindowRptdemattransCompleted);
+                _loReportProgressServiceClient.getWindowRptdemattransCompleted -= new EventHandler<FenraTo.ReportProgressDuplexProxy.getWindowRptdemattransCompletedEventArgs>(_loReportProgressServiceClient_getWindowRptdemattransCompleted);
                 ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(_loReportProgressServiceClient_PdfGeneratedCountReceived);
                 _loReportProgressServiceClient = null;
             }

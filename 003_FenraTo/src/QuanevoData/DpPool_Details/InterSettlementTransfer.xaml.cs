@@ -237,7 +237,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
             if (OptionName.Equals("brDpPoolDeta322"))
             {
                 _AddonProxy = ServiceFactory.CreateAddonServiceClient();
-                _AddonProxy.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+                _AddonProxy.GetRolesDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
                 // The option key "INTERSETTLETRANSF" has to match the key listed in the shortcut
                 // info. The result decides whether Ok is enabled.
                 _AddonProxy.GetRolesDetailsAsync("INTERSETTLETRANSF", "", "", null);

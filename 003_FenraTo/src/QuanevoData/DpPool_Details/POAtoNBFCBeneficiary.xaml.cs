@@ -35,6 +35,7 @@ using System.Data;
 using System.Data.SqlClient;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Core.Import;
+using FenraTo.Web.Reports;
 
 #endregion NameSpaces
 

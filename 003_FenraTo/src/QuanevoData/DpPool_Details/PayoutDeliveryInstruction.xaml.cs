@@ -13,6 +13,7 @@ using System.Windows;
 using System.Windows.Input;
 using System.Windows.Markup;
 using Model;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.QuanevoData.DpPool_Details
 {

@@ -512,7 +512,7 @@ namespace FenraTo.QuanevoData.FinancialDetails
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void cboOutPut_KeyDown(object sender, KeyEventArgs e)
@@ -533,7 +533,7 @@ namespace FenraTo.QuanevoData.FinancialDetails
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 this.cboOutPut.IsReadOnly = false;
             }
         }
@@ -561,7 +561,7 @@ namespace FenraTo.QuanevoData.FinancialDetails
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void BranchwiseFile_Opened(object sender, EventArgs e)
@@ -810,7 +810,7 @@ namespace FenraTo.QuanevoData.FinancialDetails
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         private void loRptSrv_getBranchwiseExpenseCompleted(object sender, FenraTo.ReportDataProxy.getBranchwiseExpenseCompletedEventArgs e)
@@ -860,7 +860,7 @@ namespace FenraTo.QuanevoData.FinancialDetails
             }
             catch (Exception ex)
             {
-                LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion

@@ -1289,7 +1289,7 @@ namespace FenraTo.QuanevoData.SubBrokerWiseDetails
 
         void _ReportProgressDuplexProxy_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
         {
-            FenraTo.ReportProgressDuplexProxy.ReportStatusByre arl = e.ReportStatusn;
+            Model.ReportStatusByre arl = e.ReportStatusn;
             _ReportStatus = (List<ReportStatus>)Serialization.Server.Deserialize(arl.ClientDetails);
             _tblExchBookDtl = grdSelectionCriteria.ItemsSource as List<tblExchBookDtl>;
 

@@ -94,7 +94,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
         /// Event Handling for CashCompanySearch
         /// </summary>
         List<GetCashCompanySearch> ListSearchComp = null;
-        ListContainer mListContainer = null;
+        List<ListContainer> mListContainer = null;
         void objMaster_SearchCashCompanyMasterCompleted(object sender, SearchCashCompanyMasterCompletedEventArgs e)
         {
             objMaster.SearchCashCompanyMasterCompleted -= objMaster_SearchCashCompanyMasterCompleted;

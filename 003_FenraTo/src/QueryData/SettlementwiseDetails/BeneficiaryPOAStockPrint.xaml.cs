@@ -16,6 +16,7 @@ using System.Diagnostics;
 using AppControls;
 using FenraTo.QueryDataProxy;
 using FenraTo.MasterProxy;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.QueryData.SettlementwiseDetails
 {

@@ -20,6 +20,7 @@ using FenraTo.AddonProxy;
 using FenraTo.ReportDataProxy;
 using AppControls;
 using LDLogWriter = FenraTo.LDErrorWriter;
+using FenraTo.Web.Reports;
 
 
 namespace FenraTo.QueryData.SettlementwiseDetails
@@ -684,7 +685,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 }
                 loWebSrv = ServiceFactory.CreateQuanevoDataClient();
                 gcUds.GridControl.ShowLoadingPanel = true;
-                loWebSrv.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(loWebSrv1_getClientlistableCompleted);
+                loWebSrv.getClientlisttableCompleted += new EventHandler<FenraTo.QueryDataProxy.getClientlisttableCompletedEventArgs>(loWebSrv1_getClientlistableCompleted);
                 loWebSrv.getClientlisttableAsync(lnSegment, lcFilter, null);
             }
             catch (Exception ex)
@@ -1749,7 +1750,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 loWebSrv.Abort();
                 loWebSrv.getDosNbfcFileCompleted -= new EventHandler<getDosNbfcFileCompletedEventArgs>(loWebSrv_getDosNbfcFileCompleted);
                 loWebSrv.getNbfcExpoCompleted -= new EventHandler<FenraTo.QueryDataProxy.getNbfcExpoCompletedEventArgs>(loWebSrv_getNbfcExpoCompleted);
-                loWebSrv.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(loWebSrv1_getClientlistableCompleted);
+                loWebSrv.getClientlisttableCompleted -= new EventHandler<FenraTo.QueryDataProxy.getClientlisttableCompletedEventArgs>(loWebSrv1_getClientlistableCompleted);
                 loWebSrv.getNbfcDetailsCompleted -= new EventHandler<getNbfcDetailsCompletedEventArgs>(loWebSrv1_getNbfcDetailsCompleted);
                 loWebSrv = null;
             }

@@ -14,6 +14,7 @@ using System.Linq;
 using System.Windows.Input;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Grid;
+using FenraTo.Web.Reports;
 
 
 namespace FenraTo.QuanevoData.DpPool_Details.Delivery_Out_Instruction

@@ -22,6 +22,7 @@ using DevExpress.Xpf.Printing;
 using System.Linq.Expressions;
 using System.Runtime.Serialization.Json;
 using System.Globalization;
+using FenraTo.Web.Reports;
 #endregion
 
 namespace FenraTo.QuanevoData.DpPool_Details.Delivery_Out_Instruction

@@ -15,6 +15,7 @@ using DevExpress.Xpf.Core;
 using FenraTo;
 using System.Collections.ObjectModel;
 using FenraTo.DayToDayProxy;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
 {

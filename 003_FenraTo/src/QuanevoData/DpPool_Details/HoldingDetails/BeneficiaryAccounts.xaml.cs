@@ -75,11 +75,11 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
         LDSearchWindow mSearchBox;
         BaseDXWindow dxZoom;
         /// <summary>
-        /// One uploader and one save dialog are created with the control and reused for its whole
-        /// lifetime, so settings left on the dialog by one use carry into the next.
+        /// The uploader is created for each upload; the save dialog is created with the control and
+        /// made anew before each export.
         /// </summary>
-        Uploader oUpload = new Uploader();
-        Microsoft.Win32.SaveFileDialog objSFD = new Microsoft.Win32.SaveFileDialog();
+        Uploader oUpload;
+        SaveFileDialog objSFD = new SaveFileDialog();
 
         /// <summary>
         /// The three tile contexts start as null and stay null until their properties are assigned,

@@ -19,6 +19,7 @@ using DevExpress.Xpf.PdfViewer;
 using DevExpress.XtraReports;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Editors;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.QuanevoData.DpPool_Details.InterDepositoryInstruction
 {
@@ -95,7 +96,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.InterDepositoryInstruction
         private void CheckRole()
         {
             _AddonProxy = ServiceFactory.CreateAddonServiceClient();
-            _AddonProxy.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+            _AddonProxy.GetRolesDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
             if (OptionName == "brDpPoolDeta792")
                 _AddonProxy.GetRolesDetailsAsync("POOLTOPRINCIPAL", "", "", null);
             else
@@ -103,7 +104,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.InterDepositoryInstruction
         }
         void _AddonProxy_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+            _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
             Crud.EnableButton(ButtonType.Ok, Convert.ToBoolean(e.Result[0]));
             if (Convert.ToBoolean(e.Result[0]) == false)
             {
@@ -678,7 +679,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.InterDepositoryInstruction
             if (_AddonProxy != null)
             {
                 _AddonProxy.Abort();
-                _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+                _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
                 _AddonProxy = null;
             }
             if (mobject != null)

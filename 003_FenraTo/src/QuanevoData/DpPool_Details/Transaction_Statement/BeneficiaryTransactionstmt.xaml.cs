@@ -24,6 +24,7 @@ using DevExpress.Xpf.Core.WPFCompatibility;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.LayoutControl;
 using DevExpress.Xpf.Grid;
+using FenraTo.Web.Reports;
 
 #endregion Using Directives
 
@@ -1515,7 +1516,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
             Enabledisablecontrol(true);
             try
             {
-                if (DeCompressor.ErrorHandle(e.Error, result: "")
+                if (DeCompressor.ErrorHandle(e.Error, "")
                     && DeCompressor.Execute(e.Result, out mContainer, true))
                 {
                     listpool = DeCompressor.Execute<List<modPoolDetails>>(mContainer[0].ListItem);
@@ -1544,7 +1545,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
             try
             {
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error, result: ""))
+                if (DeCompressor.ErrorHandle(e.Error, ""))
                 {
                     if (e.Result != null)
                     {
@@ -1583,7 +1584,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
                 Enabledisablecontrol(true);
                 lcBendpdet = string.Empty;
 
-                if (DeCompressor.ErrorHandle(e.Error, result: "") && DeCompressor.Execute(e.Result, out mContainer, true, "", ""))
+                if (DeCompressor.ErrorHandle(e.Error, "") && DeCompressor.Execute(e.Result, out mContainer, true, "", ""))
                 {
                     string lcZipFileName = e.Result.ZipName;
                     if (!string.IsNullOrWhiteSpace(lcZipFileName))
@@ -1635,7 +1636,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
             {
                 if (tcOption.Equals("SCRIP"))
                 {
-                    if (DeCompressor.ErrorHandle(e.Error, result: "")
+                    if (DeCompressor.ErrorHandle(e.Error, "")
                         && DeCompressor.Execute(e.Result, out mContainer, true))
                     {
                         leScrip.ItemsSource = _Scrip = DeCompressor.Execute<List<BenTranscriplist>>(mContainer[0].ListItem);
@@ -1645,7 +1646,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
                 else if (tcOption.Equals("CLIENT"))
                 {
                     ClientSearchwindow.GridControl.ShowLoadingPanel = false;
-                    if (DeCompressor.ErrorHandle(e.Error, result: "")
+                    if (DeCompressor.ErrorHandle(e.Error, "")
                         && DeCompressor.Execute(e.Result, out mContainer, true))
                     {
                         _Client = DeCompressor.Execute<List<getClientlisttable>>(mContainer[0].ListItem);
@@ -1671,7 +1672,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
                 Enabledisablecontrol(true);
                 lcBendpdet = string.Empty;
 
-                if (DeCompressor.ErrorHandle(e.Error, result: "") && DeCompressor.Execute(e.Result, out mList, true, "", ""))
+                if (DeCompressor.ErrorHandle(e.Error, "") && DeCompressor.Execute(e.Result, out mList, true, "", ""))
                 {
                     string lcZipFileName = e.Result.ZipName;
                     if (!string.IsNullOrWhiteSpace(lcZipFileName))
@@ -1744,7 +1745,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
             loData.getExchCompleted -= loData_getExchCompleted;
             try
             {
-                if (DeCompressor.ErrorHandle(e.Error, result: "")
+                if (DeCompressor.ErrorHandle(e.Error, "")
                     && DeCompressor.Execute(e.Result, out _Exchange, true))
                 {
                     leExch.ItemsSource = _Exchange;
@@ -1765,7 +1766,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
                 loData.getMasterDetCompleted -= loData_getMasterDetCompleted;
                 listContainer = new List<ListContainer>();
 
-                if (DeCompressor.ErrorHandle(e.Error, result: "") && DeCompressor.Execute(e.Result, out listContainer, true))
+                if (DeCompressor.ErrorHandle(e.Error, "") && DeCompressor.Execute(e.Result, out listContainer, true))
                 {                    
                     if (e.UserState.ToString() == "Branch")
                     {
@@ -1796,7 +1797,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
                 Enabledisablecontrol(true);
                 IsLoading = false;
                 loData.getBeneficiaryDetDosprintCompleted -= loData_getBeneficiaryDetDosprintCompleted;
-                if (DeCompressor.ErrorHandle(e.Error, result: ""))
+                if (DeCompressor.ErrorHandle(e.Error, ""))
                 {
 
                     int lnPtype = _PrintOptionsSC.PrintOption.Equals("File") ? 2 : (_PrintOptionsSC.PrintOption.Equals("Printer") ? 1 : 4);//Print == 1, File == 2
@@ -1816,7 +1817,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
             try
             {
                 _Mainlist = new List<BeneficiaryDetailsSC>();
-                if (DeCompressor.ErrorHandle(e.Error, result: "")
+                if (DeCompressor.ErrorHandle(e.Error, "")
                       && DeCompressor.Execute(e.Result, out _Benid, true))
                 {
 
@@ -1861,7 +1862,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
                 loData.getBeneficiarydetailsCompleted -= loData_getBeneficiarydetailsCompleted;
                 mclsZipFile = null;
 
-                if (DeCompressor.ErrorHandle(e.Error, result: "")
+                if (DeCompressor.ErrorHandle(e.Error, "")
                       && e.Result != null && DeCompressor.Execute(e.Result, out mclsZipFile, true))
                 {
                     _MainCllist = DeCompressor.DeSerializeLarge<BeneficiaryDetailsSC>(mclsZipFile, true);

@@ -17,6 +17,7 @@ using DevExpress.XtraPrinting;
 using FenraTo.LDErrorWriter;
 using System.IO;
 using System.Reflection;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.QuanevoData.Settlement_Wise_Details.PledgeUnpledge
 {
