@@ -529,7 +529,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
             // The end date is reparsed from the editor's display text after year4Dig, as
             // dd/MM/yyyy in en-GB. Text in any other shape throws FormatException, and this method
             // has no catch.
-            tdEnddate.DateTime = DateTime.ParseExact(((DevExpress.Xpf.Editors.ButtonEdit)tdEnddate).DisplayText.year4Dig(), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+            tdEnddate.DateTime = DateTime.ParseExact(Helper.year4Dig(((DevExpress.Xpf.Editors.ButtonEdit)tdEnddate).DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
 
             // A null SelectedItem makes the CODE check throw, so an exchange must be chosen before
             // this runs.
