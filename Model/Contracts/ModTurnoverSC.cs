@@ -457,10 +457,10 @@ namespace Model
             set { SetValue(ref m_tcZonefilter, value, "tcZonefilter"); }
         }
 
-        private string m_tdTransactiondate;
+        private DateTime m_tdTransactiondate;
 
         [DataMember]
-        public string tdTransactiondate
+        public DateTime tdTransactiondate
         {
             get { return m_tdTransactiondate; }
             set { SetValue(ref m_tdTransactiondate, value, "tdTransactiondate"); }
@@ -475,10 +475,10 @@ namespace Model
             set { SetValue(ref m_tnAdjustrefund, value, "tnAdjustrefund"); }
         }
 
-        private string m_tnClientAngleselection;
+        private int m_tnClientAngleselection;
 
         [DataMember]
-        public string tnClientAngleselection
+        public int tnClientAngleselection
         {
             get { return m_tnClientAngleselection; }
             set { SetValue(ref m_tnClientAngleselection, value, "tnClientAngleselection"); }
