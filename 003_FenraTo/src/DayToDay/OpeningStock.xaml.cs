@@ -533,7 +533,7 @@ namespace FenraTo.DayToDay
 
         void Import()
         {         
-            if (MessageHelper.Show("Would you like to Import File?", "File Import", messageBoxButtonType: AppControls.MsgBoxBtnType.YesNo) == AppControls.ErrorWindow.Result.Yes)
+            if (MessageHelper.Show("Would you like to Import File?", "File Import", vButtonType: AppControls.MsgBoxBtnType.YesNo) == AppControls.ErrorWindow.Result.Yes)
             {
                 gridScripDetails.ShowLoadingPanel = true;
                 objDialog = new OpenFileDialog();
@@ -640,7 +640,7 @@ namespace FenraTo.DayToDay
                             return;
                         }                        
                     }
-                    msg = MessageHelper.Show(string.Format("Would you like to Save {0} Details?", Title), "Save", messageBoxButtonType: AppControls.MsgBoxBtnType.YesNo);
+                    msg = MessageHelper.Show(string.Format("Would you like to Save {0} Details?", Title), "Save", vButtonType: AppControls.MsgBoxBtnType.YesNo);
                     if (msg == ErrorWindow.Result.Yes)
                     {
                         IsLoading = true;
@@ -822,7 +822,7 @@ namespace FenraTo.DayToDay
 
         void DeleteRow()
         {
-            if (MessageHelper.Show("Would you like to Delete this Row ?", "Delete Row", messageBoxButtonType: AppControls.MsgBoxBtnType.YesNo) == AppControls.ErrorWindow.Result.Yes)
+            if (MessageHelper.Show("Would you like to Delete this Row ?", "Delete Row", vButtonType: AppControls.MsgBoxBtnType.YesNo) == AppControls.ErrorWindow.Result.Yes)
             {
                 if (viewScripDetails.FocusedRowHandle == 0 & gridScripDetails.VisibleRowCount == 1)
                 {

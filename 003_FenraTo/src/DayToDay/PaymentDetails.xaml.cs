@@ -81,7 +81,7 @@ namespace FenraTo.DayToDay
         Model.PayReqClientStatusCheck PaymentEntryStatus = new PayReqClientStatusCheck();
 
         List<string> Roles = new List<string>();
-        App app = (App)Application.Current;
+        FenraTo.App app = (FenraTo.App)Application.Current;
         public PaymentDetails()
         {
             this.InitializeComponent();
@@ -871,7 +871,7 @@ namespace FenraTo.DayToDay
             string Msgbox = string.Empty;
 
             double? Payout = this.PaymentRequestEntity.ReceivedAmt == null ? 0 : this.PaymentRequestEntity.ReceivedAmt;
-            double DifferenceValue = (this.PaymentRequestEntity.ClearBalance) - Convert.ToDouble(Payout);
+            double DifferenceValue = Convert.ToDouble(this.PaymentRequestEntity.ClearBalance) - Convert.ToDouble(Payout);
 
             if (!string.IsNullOrWhiteSpace(this.PaymentRequestEntity.Clientcode))
             {

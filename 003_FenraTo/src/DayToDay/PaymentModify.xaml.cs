@@ -142,7 +142,7 @@ namespace FenraTo.DayToDay {
         /// </summary>
         private void RefreshClick() {
             this.IsLoading = true;
-            this._ProxyMain = MainReportProxy.ServiceFactory.CreateMainReportsClient();
+            this._ProxyMain = ServiceFactory.CreateMainReportsClient();
             this._ProxyMain.getMutFundNotRegisterCompleted += _ProxyMain_getMutFundNotRegisterCompleted;
             this._ProxyMain.getMutFundNotRegisterAsync(null);
         }
@@ -302,7 +302,7 @@ namespace FenraTo.DayToDay {
             this.objUploader.FileUploadCompleted -= objUploader_FileUploadCompleted;
             // The server call is made only when the upload state reads "Uploaded".
             if (((object) e.ItemInfo.State).ToString() == "Uploaded") {
-                this._Proxy = DayToDayProxy.ServiceFactory.CreateDayToDayClient();
+                this._Proxy = ServiceFactory.CreateDayToDayClient();
                 this._Proxy.LDImport_PaymentRequestCompleted += _Proxy_LDImport_PaymentRequestCompleted;
                 // The server is given the uploaded name with ".txt" swapped for ".xml". The module
                 // name contains no ".txt", so only the extension changes.

@@ -162,9 +162,9 @@ namespace FenraTo.Import
                 // The grid already shows the data. Saving only happens through the export preview
                 // when the user answers Yes; "A" is passed where other conversions pass a
                 // last-transaction value.
-                _confirmationWindow.WorkDone += (s1, res) =>
+                _confirmationWindow.WorkDone += res =>
                 {
-                    if (res == ConfirmationWindow.Result.Yes)
+                    if (res)
                     {
                         ShowExportPreview _ShowExportPreview = new ShowExportPreview();
                         _ShowExportPreview.lsErrorCode = lsErrorCode;
@@ -197,9 +197,9 @@ namespace FenraTo.Import
                 _FilteredList = _listRCBCL.Where(p => p.NQUANTITY > 0).ToList();
                 this.grdImportData.ItemsSource = _FilteredList;
                 ConfirmationWindow _confirmationWindow = new ConfirmationWindow("Would you Wish To Save the RCBDL file ?", "Confirmation Window");
-                _confirmationWindow.WorkDone += (s1, res) =>
+                _confirmationWindow.WorkDone += res =>
                 {
-                    if (res == ConfirmationWindow.Result.Yes)
+                    if (res)
                     {
                         ShowExportPreview _ShowExportPreview = new ShowExportPreview();
                         _ShowExportPreview.lsErrorCode = lsErrorCode;
@@ -237,9 +237,9 @@ namespace FenraTo.Import
                 _FilteredList = _listRCBCL.Where(p => p.NQUANTITY > 0).ToList();
                 this.grdImportData.ItemsSource = _FilteredList;
                 ConfirmationWindow _confirmationWindow = new ConfirmationWindow("Would you Wish To Save the ARBDL file ?", "Confirmation Window");
-                _confirmationWindow.WorkDone += (s1, res) =>
+                _confirmationWindow.WorkDone += res =>
                 {
-                    if (res == ConfirmationWindow.Result.Yes)
+                    if (res)
                     {
                         ShowExportPreview _ShowExportPreview = new ShowExportPreview();
                         _ShowExportPreview.lsErrorCode = lsErrorCode;
@@ -456,9 +456,9 @@ namespace FenraTo.Import
             if (DeCompressor.ErrorHandle(e.Error))
             {
                 ConfirmationWindow _confirmationWindow = new ConfirmationWindow("Would you Wish To Save the POA Registration File ?", "Confirmation Window");
-                _confirmationWindow.WorkDone += (s1, res) =>
+                _confirmationWindow.WorkDone += res =>
                 {
-                    if (res == ConfirmationWindow.Result.Yes)
+                    if (res)
                     {
                         SaveFileDialog _save = new SaveFileDialog();
                         _save.FileName = e.vFileDetail.ZipName;

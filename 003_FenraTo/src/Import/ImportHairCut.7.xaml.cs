@@ -89,7 +89,7 @@ namespace FenraTo.Import
                     else
                     {
                         ConfirmationWindow CnfWindow = new ConfirmationWindow("Would you Wish To Save the NSE Square Off file ?", "Confirmation Window");
-                        CnfWindow.WorkDone += delegate(object senders, bool IsOk)
+                        CnfWindow.WorkDone += delegate(bool IsOk)
                         {
                             if (IsOk)
                             {
@@ -134,7 +134,7 @@ namespace FenraTo.Import
                 else
                 {
                     ConfirmationWindow CnfWindow = new ConfirmationWindow("Do you want to Save the External Bank File ?", "Confirmation Window");
-                    CnfWindow.WorkDone += delegate(object senders, bool IsOk)
+                    CnfWindow.WorkDone += delegate(bool IsOk)
                     {
                         if (IsOk)
                         {
@@ -229,7 +229,7 @@ namespace FenraTo.Import
         {
             grdImportData.ItemsSource = _listFOBanScrip;
             ConfirmationWindow CnfWindow = new ConfirmationWindow("Would you Wish To Save the FO Ban Scrip file ?", "Confirmation Window");
-            CnfWindow.WorkDone += delegate(object senders, bool IsOk)
+            CnfWindow.WorkDone += delegate(bool IsOk)
             {
                 if (IsOk)
                 {

@@ -318,7 +318,7 @@ namespace FenraTo.Import
                         lstFields.Add("||||||||||");
                         // The date of birth is always written as MM/dd/yyyy, whatever the culture
                         // of the machine.
-                        lstFields.Add(FormatField(lioDataTable.DDATEOFBIRTH.ToString("MM/dd/yyyy"), strFormat, "s73"));
+                        lstFields.Add(FormatField(Convert.ToDateTime(lioDataTable.DDATEOFBIRTH).ToString("MM/dd/yyyy"), strFormat, "s73"));
                         lstFields.Add("||||||||");
                         lnRow++;
                         BuildStringOfRow(strBuilder, lstFields, strFormat, null);

@@ -459,7 +459,7 @@ namespace FenraTo.Import
                         }
                         chkSCPaymentImport.Select(x => x).ToList().ForEach(SCPaymentImport =>
                             {
-                                SCPaymentImport.inSelected = false;
+                                SCPaymentImport.inSelected = 0;
                             }
                             );
                         // The source is set to null and then set again so the grid reloads and
@@ -484,7 +484,7 @@ namespace FenraTo.Import
                         // of the grid.
                         chkJVImportTemp.Select(x => x).ToList().ForEach(jvRow =>
                         {
-                            jvRow.inSelected = false;
+                            jvRow.inSelected = 0;
                         }
                         );
                         grdPaymentImport.ItemsSource = null;
@@ -504,7 +504,7 @@ namespace FenraTo.Import
                         }
                         chkSCReciptImportTemp.Select(x => x).ToList().ForEach(receiptRow =>
                         {
-                            receiptRow.inSelected = false;
+                            receiptRow.inSelected = 0;
                         }
                         );
                         grdPaymentImport.ItemsSource = null;
@@ -541,7 +541,7 @@ namespace FenraTo.Import
                         }
                         chkSCPaymentImport.Select(x => x).ToList().ForEach(SCPaymentImport =>
                         {
-                            SCPaymentImport.inSelected = true;
+                            SCPaymentImport.inSelected = 1;
                         }
                             );
                         grdPaymentImport.ItemsSource = null;
@@ -563,7 +563,7 @@ namespace FenraTo.Import
                         // the same way as unticking.
                         chkJVImportTemp.Select(x => x).ToList().ForEach(jvRow =>
                         {
-                            jvRow.inSelected = true;
+                            jvRow.inSelected = 1;
                         }
                             );
                         grdPaymentImport.ItemsSource = null;
@@ -582,7 +582,7 @@ namespace FenraTo.Import
                         }
                         chkSCReciptImportTemp.Select(x => x).ToList().ForEach(receiptRow =>
                         {
-                            receiptRow.inSelected = true;
+                            receiptRow.inSelected = 1;
                         }
                             );
                         grdPaymentImport.ItemsSource = null;

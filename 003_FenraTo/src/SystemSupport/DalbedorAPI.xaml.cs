@@ -20,7 +20,7 @@ namespace FenraTo.SystemSupport
     {
         #region Variables
 
-        App app = (App)Application.Current;
+        FenraTo.App app = (FenraTo.App)Application.Current;
         SystemSupportServiceClient sobj = null;
         List<tbllds> lstShortcutInfo = null;
 

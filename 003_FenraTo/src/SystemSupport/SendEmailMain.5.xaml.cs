@@ -177,8 +177,8 @@ namespace FenraTo.SystemSupport
 			where x.cStatus == "Y"
 			select x.cClientCode);
 			this.NotionalPL.OOWNCODE = this.Contractclientcode;
-			this.NotionalPL.CashString = base.PrepareExchangeOption("SAUDA", this.exch);
-			this.NotionalPL.FoString = base.PrepareExchangeOption("FOSAUDA", this.exch);
+			this.NotionalPL.CashString = this.PrepareExchangeOption("SAUDA", this.exch);
+			this.NotionalPL.FoString = this.PrepareExchangeOption("FOSAUDA", this.exch);
 			this.NotionalPL.FormType = 0;
 			this.NotionalPL.OperatorCriteria = "";
 			this.NotionalPL.tlIncludebf = true;
@@ -277,8 +277,8 @@ namespace FenraTo.SystemSupport
 			where x.cStatus == "Y"
 			select x.cClientCode);
 			this.TransaCrit.OOWNCODE = this.Contractclientcode;
-			this.TransaCrit.CashString = base.PrepareExchangeOption("SAUDA", this.exch);
-			this.TransaCrit.FoString = base.PrepareExchangeOption("FOSAUDA", this.exch);
+			this.TransaCrit.CashString = this.PrepareExchangeOption("SAUDA", this.exch);
+			this.TransaCrit.FoString = this.PrepareExchangeOption("FOSAUDA", this.exch);
 			this.TransaCrit.FormType = 0;
 			this.TransaCrit.OperatorCriteria = "";
 			this.TransaCrit.tlIncludebf = false;

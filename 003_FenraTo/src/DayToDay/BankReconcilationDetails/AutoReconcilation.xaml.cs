@@ -563,7 +563,7 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
                                                 // exactly, every other candidate is locked, which
                                                 // closes the line to further matches.
                                                 x.isEnabled = (sumRecieptAmount != selectedBankStatement.nCreditamount ||
-                                                               sumPaymentAmount != selectedBankStatement.nDebitamount) && !x.isSelected;
+                                                               Convert.ToDecimal(sumPaymentAmount) != selectedBankStatement.nDebitamount) && !x.isSelected;
                                             }
                                         });
                 }

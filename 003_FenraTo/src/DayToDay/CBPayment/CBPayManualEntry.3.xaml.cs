@@ -153,7 +153,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             else if (leCashbank.SelectedIndex >= 0 && lcMode == "ADD")
             {
-                loWebSrv = AppControls.ServiceFactory.CreateDayToDayClient();
+                loWebSrv = FenraTo.ServiceFactory.CreateDayToDayClient();
                 loWebSrv.getLastChqNoWithDRCRCompleted += loWebSrv_getLastChqNoWithDRCRCompleted;
                 loWebSrv.getLastChqNoWithDRCRAsync(leCashbank_SelectedItem[leCashbank.SelectedIndex].OOWNCODE, (leSeries.SelectedItem as Model.getSeriesmaster).SERIESCODE);                
             }

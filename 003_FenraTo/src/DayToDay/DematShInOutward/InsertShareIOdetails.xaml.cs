@@ -48,7 +48,7 @@ namespace FenraTo.DayToDay.DematShInOutward
             FillAllCombo();
             CrudNavigation();
             ShortCutBind();
-            viwDistinctiveDet.PreviewKeyPressed += new EventHandler<PreviewKeyPressedArgs>(viwDistinctiveDet_PreviewKeyPressed);
+            viwDistinctiveDet.PreviewKeyPressed += new EventHandler<AppControls.PreviewKeyPressedArgs>(viwDistinctiveDet_PreviewKeyPressed);
             viwDistinctiveDet.FocusedColumnChanged += viwDistinctiveDet_FocusedColumnChanged;
             viwDistinctiveDet.CellValueChanged +=viwDistinctiveDet_CellValueChanged;
             viwDistinctiveDet.ShowingEditor += viwDistinctiveDet_ShowingEditor;
@@ -110,7 +110,7 @@ namespace FenraTo.DayToDay.DematShInOutward
 
                     if (param.cmbCheckCritria.Contains("Check T.D. Date"))
                     {
-                        if (listDistinctiveDet[rowHndl].TDdate.Date < param.BKDate.Value.Date)
+                        if (listDistinctiveDet[rowHndl].TDdate.Value.Date < param.BKDate.Value.Date)
                         {
                             MessageHelper.Show("Td is out of Date", "Td Date Problem", grdDistinctiveDet,
                                 grdDistinctiveDet.Columns["TDdate"]);
@@ -520,7 +520,7 @@ namespace FenraTo.DayToDay.DematShInOutward
 
         public void Dispose()
         {
-            viwDistinctiveDet.PreviewKeyPressed -= new EventHandler<PreviewKeyPressedArgs>(viwDistinctiveDet_PreviewKeyPressed);
+            viwDistinctiveDet.PreviewKeyPressed -= new EventHandler<AppControls.PreviewKeyPressedArgs>(viwDistinctiveDet_PreviewKeyPressed);
             viwDistinctiveDet.FocusedColumnChanged -= viwDistinctiveDet_FocusedColumnChanged;
             viwDistinctiveDet.CellValueChanged -= viwDistinctiveDet_CellValueChanged;
             viwDistinctiveDet.ShowingEditor -= viwDistinctiveDet_ShowingEditor;
@@ -1989,7 +1989,7 @@ namespace FenraTo.DayToDay.DematShInOutward
             }
         }
 
-        void viwDistinctiveDet_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        void viwDistinctiveDet_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             EvraNex view = sender as EvraNex;
             GridControl grid = view.Grid;

@@ -27,6 +27,11 @@ namespace FenraTo.DayToDay.DematShInOutward
     {
         private sealed partial class rj
         {
+            public ScripWiseDematDetails ahuq;
+            public int i;
+            public string tcSelectedExchange = string.Empty, lcdpcode = string.Empty, lcDpid = string.Empty, lcFlag = string.Empty;
+            public short lnProduct;
+
             public void OnClientSearchCompleted(object src, getClientSearchbyClientCodeCompletedEventArgs eE)
             {
                 List<Model.CLDetMasterSC> a;

@@ -563,8 +563,12 @@ namespace FenraTo.DayToDay.DematShInOutward
                 SelectedIndex = 0,
                 Background = ((System.Windows.Media.SolidColorBrush)Application.Current.Resources["ThemeColor_" + DevExpress.Xpf.Core.ThemeManager.ApplicationThemeName]),
             };
-            DialogClosedDelegate lcEmailClosedDel = (DialogResult, lcListBox) =>
-            {
+            DialogClosedDelegate lcEmailClosedDel = dialogResult => { AnonymousMethod1(dialogResult, lcList); };
+            FloatingContainer.ShowDialogContent(lcList, this.gridAllocateDetails.View, new Size(250, 200), new FloatingContainerParameters() { ClosedDelegate = lcEmailClosedDel, Title = "Select Dp Code/ID", ShowModal = true });
+        }
+
+        private bool AnonymousMethod1(bool? DialogResult, ListBoxEdit lcListBox)
+        {
                 try
                 {
                     this.gridAllocateDetails.View.ShowEditor();
@@ -590,8 +594,6 @@ namespace FenraTo.DayToDay.DematShInOutward
                     LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                     return false;
                 }
-            };
-            FloatingContainer.ShowDialogContent(lcList, this.gridAllocateDetails.View, new Size(250, 200), new FloatingContainerParameters() { ClosedDelegate = lcEmailClosedDel, Title = "Select Dp Code/ID", ShowModal = true });
         }
 
         private void geclient_DefaultButtonClick(object sender, RoutedEventArgs e)

@@ -33,6 +33,12 @@ namespace FenraTo.DayToDay.DematShInOutward
     // Interaction logic for ScripWiseDematDetails.xaml
     public partial class ScripWiseDematDetails : BaseControl
     {
+        // The scrip code SearchCashCompanyMasterCompleted answers for, whether the grid's editor
+        // validation is active, and the grid column the editor returns to after a client lookup.
+        private string scrpcode = string.Empty;
+        private bool initializing;
+        private string field = string.Empty;
+
         /// <summary>
         /// Handles the company-master lookup for the scrip code in scrpcode. When a match is found,
         /// ISIN codes are fetched next. For the second account selection, the client holdings for
@@ -246,7 +252,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                             }
                         };
 
-                        IsLoading = true; mClient.getClientSearchbyClientCodeAsync(code);
+                        IsLoading = true; mClient.getClientSearchbyClientCodeAsync(code, "");
                     }
                     else
                     {

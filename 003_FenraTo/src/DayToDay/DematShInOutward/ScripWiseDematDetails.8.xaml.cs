@@ -57,6 +57,44 @@ namespace FenraTo.DayToDay.DematShInOutward
 {
     public partial class ScripWiseDematDetails : BaseControl, IBaseControl
     {
+        // The lookup getClientSearchbyClientCode_ByClosingScr answers: where it was made from
+        // ("Client", "ClientSelection" or "grid"), the grid row it fills and the client code asked.
+        private string calledfrom = string.Empty;
+        private int gridrowhandle;
+        private string clcode = string.Empty;
+
+        // Depository account rules for a grid row, tried in order until one matches.
+        private List<Func<CLDetMasterSC, bool>> GetGridDpFilters(string tcSelectedExchange)
+        {
+            List<Func<CLDetMasterSC, bool>> lcRules = new List<Func<CLDetMasterSC, bool>>();
+            lcRules.Add(p => p.cFirmBen.Equals("Y") && p.cExchange.Equals(tcSelectedExchange));
+            lcRules.Add(p => p.cFirmBen.Equals("Y") && !p.cExchange.Equals(tcSelectedExchange));
+            lcRules.AddRange(GetGridAutoPayoutDpFilters(tcSelectedExchange));
+            return lcRules;
+        }
+
+        // Pay-out status "AR" or "AF": firm-beneficiary accounts are not considered.
+        private List<Func<CLDetMasterSC, bool>> GetGridAutoPayoutDpFilters(string tcSelectedExchange)
+        {
+            List<Func<CLDetMasterSC, bool>> lcRules = new List<Func<CLDetMasterSC, bool>>();
+            lcRules.Add(p => p.cRestrict.Equals("N") && p.cFirmBen.Equals("N") && p.cPOA.Equals("Y") && p.cExchange.Equals(tcSelectedExchange));
+            lcRules.Add(p => p.cRestrict.Equals("N") && p.cFirmBen.Equals("N") && p.cPOA.Equals("Y") && !p.cExchange.Equals(tcSelectedExchange));
+            lcRules.Add(p => p.cRestrict.Equals("N") && p.cFirmBen.Equals("N") && p.cExchange.Equals(tcSelectedExchange));
+            lcRules.Add(p => p.cRestrict.Equals("N") && p.cFirmBen.Equals("N") && !p.cExchange.Equals(tcSelectedExchange));
+            return lcRules;
+        }
+
+        // The header lookup picks its account by the same rules as a grid row.
+        private List<Func<CLDetMasterSC, bool>> GetClientDpFilters(string tcSelectedExchange)
+        {
+            return GetGridDpFilters(tcSelectedExchange);
+        }
+
+        private List<Func<CLDetMasterSC, bool>> GetClientAutoPayoutDpFilters(string tcSelectedExchange)
+        {
+            return GetGridAutoPayoutDpFilters(tcSelectedExchange);
+        }
+
         /// <summary>
         /// Completion handler for the async client-code lookup. What it does depends on calledfrom:
         /// "Client" and "ClientSelection" fill header fields in param, and "grid" fills the

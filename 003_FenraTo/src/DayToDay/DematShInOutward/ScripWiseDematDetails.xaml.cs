@@ -78,7 +78,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                 Trasdt = DateTime.Now,
                 Sharedt = DateTime.Now
             };
-            viewAllocateDetails.PreviewKeyPressed += new EventHandler<PreviewKeyPressedArgs>(viewAllocateDetails_PreviewKeyPressed);
+            viewAllocateDetails.PreviewKeyPressed += new EventHandler<AppControls.PreviewKeyPressedArgs>(viewAllocateDetails_PreviewKeyPressed);
             viewAllocateDetails.FocusedColumnChanged += new FocusedColumnChangedEventHandler(viewAllocateDetails_FocusedColumnChanged);
             gridAllocateDetails.CurrentItemChanged += gridAllocateDetails_CurrentItemChanged;
             viewAllocateDetails.ShowingEditor += new ShowingEditorEventHandler(viewAllocateDetails_ShowingEditor);
@@ -284,7 +284,7 @@ namespace FenraTo.DayToDay.DematShInOutward
         /// </summary>
         /// <param name="sender"></param>
         /// <param name="e"></param>
-        void viewAllocateDetails_PreviewKeyPressed(object sender, PreviewKeyPressedArgs e)
+        void viewAllocateDetails_PreviewKeyPressed(object sender, AppControls.PreviewKeyPressedArgs e)
         {
             EvraNex gridView = sender as EvraNex;
             GridControl grid = gridView.Grid;

@@ -594,7 +594,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                     lcCurrenItem.NewMarketValue = 0;
                 else
                     lcCurrenItem.NewMarketValue = lcCurrenItem.MarketRate * Convert.ToDouble(e.Value);
-                DeliveryRequestContext.TotalRequestAmount = lcCurrenItem.TotalRequestAmount = _DeliveryrequestList.Sum(p => p.NewMarketValue);
+                DeliveryRequestContext.TotalRequestAmount = lcCurrenItem.TotalRequestAmount = Convert.ToDecimal(_DeliveryrequestList.Sum(p => p.NewMarketValue));
             }
             else if (e.Column == coldp)
             {

@@ -354,7 +354,7 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
                 UploadProgressBar.Items.Add( new ItemInfo(vFileInfo.Name, stream));
                 // The upload handler address is taken from the application's service URL by
                 // replacing the service file name, so both must be hosted side by side.
-                UploadProgressBar.WebHandlerUri =new Uri((Application.Current as App).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
+                UploadProgressBar.WebHandlerUri =new Uri((Application.Current as FenraTo.App).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
                 UploadProgressBar.UploadError += new EventHandler<UploadErrorEventArgs>(UploadProgressBar_UploadError);
                 UploadProgressBar.FileUploadCompleted += new EventHandler<UploadItemEventArgs>(UploadProgressBar_FileUploadCompleted);
                 UploadProgressBar.TotalUploadCompleted += new EventHandler(UploadProgressBar_TotalUploadCompleted);

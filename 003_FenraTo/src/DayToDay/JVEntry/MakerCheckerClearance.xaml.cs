@@ -489,7 +489,7 @@ namespace FenraTo.DayToDay.JVEntry
                 MessageHelper.Show("At least select one Exchange", "Exchange Problem", cmbExchange);
                 return false;
             }
-            if (param.tnProductcode == 0 && !param.tcProductfilter.HasValue)
+            if (param.tnProductcode == 0 && string.IsNullOrEmpty(param.tcProductfilter))
             {
                 MessageHelper.Show("At least select one Product", "Product Problem", cmbProdCd);
                 return false;

@@ -811,7 +811,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     var Temp = Text.Split(new[] { "|" }, StringSplitOptions.None);
 
                     foreach (var item in lstLogEvent.Where(x => x.CEXCHCODE.Trim() == Convert.ToString(Temp[0]) && x.CBOOKTYPECODE.Trim() == Convert.ToString(Temp[1])
-                                                               && x.NSETTLEMENT == Convert.ToUInt64(Temp[2]) && x.CCLIENTCODE.Trim() == Convert.ToString(Temp[3]) && x.CSCRIPCODE.Trim() == Convert.ToString(Temp[4])
+                                                               && x.NSETTLEMENT == Convert.ToInt64(Temp[2]) && x.CCLIENTCODE.Trim() == Convert.ToString(Temp[3]) && x.CSCRIPCODE.Trim() == Convert.ToString(Temp[4])
                                                                && x.NPRODUCTCODE == Convert.ToUInt16(Temp[6])))
                     {
                         double lnPermitQty = Convert.ToDouble(Temp[5]);

@@ -105,7 +105,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     var loTranDate = sender as DevExpress.Xpf.Editors.DateEdit;
                     if (loTranDate.EditValue == null)
                         loTranDate.DateTime = DateTime.Now;
-                    if (Helper.DateCheck(dtpTranDate, FenraTo.CommonSetup.CurrentCompany.Startdate, FenraTo.CommonSetup.CurrentCompany.Enddate))
+                    if (Helper.DateCheck(dtpTranDate, FenraTo.CurrentCompany.Startdate, FenraTo.CurrentCompany.Enddate))
                     {
                         if (leExchBookType.ItemsSource == null)
                             CallSettlement();
@@ -191,27 +191,27 @@ namespace FenraTo.DayToDay.ShareIODemat
                 AppControls.MessageHelper.Show("Payout Date Cannot be less than 3 days of login date");
                 return false;
             }
-            else if ((lcOption != "brDematStock2890") && (dtpFinDrCr.DateTime.Date < DateTime.ParseExact(FenraTo.CommonSetup.CurrentCompany.FinStartdate, "dd/MM/yyyy", new CultureInfo("en-GB")) | dtpFinDrCr.DateTime.Date > DateTime.ParseExact(FenraTo.CommonSetup.CurrentCompany.FinEnddate, "dd/MM/yyyy", new CultureInfo("en-GB"))))
+            else if ((lcOption != "brDematStock2890") && (dtpFinDrCr.DateTime.Date < DateTime.ParseExact(FenraTo.CurrentCompany.FinStartdate, "dd/MM/yyyy", new CultureInfo("en-GB")) | dtpFinDrCr.DateTime.Date > DateTime.ParseExact(FenraTo.CurrentCompany.FinEnddate, "dd/MM/yyyy", new CultureInfo("en-GB"))))
             {
                 AppControls.MessageHelper.Show("Financial Date Should fall between the Dates Specified in Setup Parameter");
                 return false;
             }
-            else if (dtpHoldUpto.DateTime.Date < DateTime.ParseExact(FenraTo.CommonSetup.CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB")) | dtpHoldUpto.DateTime.Date > DateTime.ParseExact(FenraTo.CommonSetup.CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB")))
+            else if (dtpHoldUpto.DateTime.Date < DateTime.ParseExact(FenraTo.CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB")) | dtpHoldUpto.DateTime.Date > DateTime.ParseExact(FenraTo.CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB")))
             {
                 AppControls.MessageHelper.Show("Holding Date Should fall between the Dates Specified in Setup Parameter");
                 return false;
             }
-            else if (dtpExecDate.DateTime.Date < DateTime.ParseExact(FenraTo.CommonSetup.CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB")) | dtpExecDate.DateTime.Date > DateTime.ParseExact(FenraTo.CommonSetup.CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB")))
+            else if (dtpExecDate.DateTime.Date < DateTime.ParseExact(FenraTo.CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB")) | dtpExecDate.DateTime.Date > DateTime.ParseExact(FenraTo.CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB")))
             {
                 AppControls.MessageHelper.Show("Holding Date Should fall between the Dates Specified in Setup Parameter");
                 return false;
             }
-            else if (dtpLastPayDt.DateTime.Date < DateTime.ParseExact(FenraTo.CommonSetup.CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB")) | dtpLastPayDt.DateTime.Date > DateTime.ParseExact(FenraTo.CommonSetup.CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB")))
+            else if (dtpLastPayDt.DateTime.Date < DateTime.ParseExact(FenraTo.CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB")) | dtpLastPayDt.DateTime.Date > DateTime.ParseExact(FenraTo.CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB")))
             {
                 AppControls.MessageHelper.Show("Payout Date should fall between the Dates Specified in Setup Parameter");
                 return false;
             }
-            else if (dtpTranDate.DateTime.Date < DateTime.ParseExact(FenraTo.CommonSetup.CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB")) | dtpTranDate.DateTime.Date > DateTime.ParseExact(FenraTo.CommonSetup.CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB")))
+            else if (dtpTranDate.DateTime.Date < DateTime.ParseExact(FenraTo.CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB")) | dtpTranDate.DateTime.Date > DateTime.ParseExact(FenraTo.CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB")))
             {
                 AppControls.MessageHelper.Show("Transaction Date Should fall between the Dates Specified in Setup Parameter");
                 return false;

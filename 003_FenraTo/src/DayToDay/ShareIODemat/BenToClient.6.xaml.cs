@@ -585,9 +585,9 @@ namespace FenraTo.DayToDay.ShareIODemat
             {
                 ConfirmationWindow confrmpopUP = new ConfirmationWindow("Would you Wish To Download the Csv file ?", "Confirmation Window");
 
-                confrmpopUP.WorkDone += ((s1, e1) =>
+                confrmpopUP.WorkDone += (confirmed =>
                 {
-                    if (e1.confirm == "no")
+                    if (!confirmed)
                     {
                         return;
                     }

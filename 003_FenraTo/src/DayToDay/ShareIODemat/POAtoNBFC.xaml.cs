@@ -592,7 +592,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 strBooktypeName = item.CGROUPNAME;
                 strExch = item.CEXCHCODE;
                 strOp_Date = item.OP_DATE.ToString("dd/MM/yyyy");
-                strCl_Date = item.CL_DATE.ToString("dd/MM/yyyy");
+                strCl_Date = Convert.ToDateTime(item.CL_DATE).ToString("dd/MM/yyyy");
                 dtOp_Date = item.OP_DATE;
                 dtPayout_Date_S = item.PAYOUT_DATE_S;
 

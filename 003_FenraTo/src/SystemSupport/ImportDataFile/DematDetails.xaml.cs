@@ -1321,7 +1321,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 fileStream = vFileInfo.OpenRead();
 
                 UploadProgressBar.Items.Add(new ItemInfo(vFileInfo.Name, fileStream));
-                UploadProgressBar.WebHandlerUri = new Uri(((App)Application.Current).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
+                UploadProgressBar.WebHandlerUri = new Uri(((FenraTo.App)Application.Current).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
                 UploadProgressBar.UploadError += new EventHandler<UploadErrorEventArgs>(UploadProgressBar_UploadError);
                 UploadProgressBar.FileUploadCompleted += new EventHandler<UploadItemEventArgs>(UploadProgressBar_FileUploadCompleted);
                 UploadProgressBar.Visibility = System.Windows.Visibility.Visible;

@@ -13,6 +13,7 @@ using DevExpress.Xpf.Core;
 using System.Data;
 using ICSharpCode.SharpZipLib.Zip;
 using Model;
+using FenraTo.Web.Reports;
 
 
 namespace FenraTo.SystemSupport.MenuLevelSecurity
