@@ -627,7 +627,7 @@ namespace FenraTo.DayToDay.CBPayment
             // number above zero.
             if (obj.nBatchNo > 0)
             {
-                var temrPrt = new PaymentDetails(obj.nBatchNo, "", "");
+                var temrPrt = new FenraTo.MainReport.ChequePrintout.PaymentDetails(obj.nBatchNo, "", "");
                 temrPrt.ActAsTabControl = true;
                 TabSelection5.Visibility = Visibility.Visible;
                 TabSelection5.Content = temrPrt;

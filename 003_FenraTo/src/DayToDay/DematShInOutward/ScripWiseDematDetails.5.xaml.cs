@@ -591,7 +591,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                 }
                 catch (Exception ex)
                 {
-                    LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                    FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                     return false;
                 }
         }

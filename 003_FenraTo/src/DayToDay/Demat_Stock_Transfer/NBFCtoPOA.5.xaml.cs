@@ -527,7 +527,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 // The combo is cleared before the result is checked, so an error or an empty
                 // result never leaves the previous date's settlements selectable.
                 if (DeCompressor.ErrorHandle(e.Error, "Transaction Date problem", dtend) &&
-                    DeCompressor.Execute(e.Result, out lstStlemntMstr2, isUpdate: true))
+                    DeCompressor.Execute(e.Result, out lstStlemntMstr2))
                 {
                     if (lstStlemntMstr2.Count > 0)
                     {

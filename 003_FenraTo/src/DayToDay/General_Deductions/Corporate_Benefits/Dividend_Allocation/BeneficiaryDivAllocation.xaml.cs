@@ -527,7 +527,7 @@ namespace FenraTo.DayToDay.General_Deductions.Corporate_Benefits.Dividend_Alloca
 
                 lcHeaderText = lcHeaderText + string.Format("Scrip Code : {0}      Scrip Name : {1}|", _Mainlist[0].CSCRIPCODE, _Mainlist[0].CSCRIPNAME);
                 lcHeaderText = lcHeaderText + string.Format("For Transaction Date Upto to : {0}      Rate per Share : {1} |", _Mainlist[0].tdValiduptodt.ToString("dd/MM/yyyy"), _Mainlist[0].NRATEPERSHARE);
-                string lcRetString = TalteTra.ExportToExcel.ExportDataGrid(grConClientAllocation, tcOptionName.Equals("brDividendAl1431") ? "DivAllocatforPool" : "BendivAllocat", tcOptionName.Equals("brDividendAl1431") ? "DivAllocatforPool" : "BendivAllocat", lcHeaderText, CurrentCompany.Telnofen, "", "", AppResources.XLVersion, headerColumns: 0);
+                string lcRetString = TalteTra.ExportToExcel.ExportDataGrid(grConClientAllocation, tcOptionName.Equals("brDividendAl1431") ? "DivAllocatforPool" : "BendivAllocat", tcOptionName.Equals("brDividendAl1431") ? "DivAllocatforPool" : "BendivAllocat", lcHeaderText, CurrentCompany.Telnofen, "", "", AppResources.XLVersion);
                 if (!string.IsNullOrWhiteSpace(lcRetString))
                 {
                     MessageHelper.Show(lcRetString, "Export Done", "");
