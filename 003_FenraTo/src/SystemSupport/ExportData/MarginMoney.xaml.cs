@@ -253,7 +253,7 @@ namespace FenraTo.SystemSupport.ExportData
             try
             {
 
-                ReportProgressDuplexProxy.ReportStatusByre statusMgs = e.ReportStatusn;
+                Model.ReportStatusByre statusMgs = e.ReportStatusn;
                 _ReportStatus = (List<Model.ReportStatus>)Serialization.Server.Deserialize(statusMgs.ClientDetails);
                 String Status = "PDF File Generation Completed";
                 foreach (var item in _ReportStatus)
