@@ -161,7 +161,7 @@ namespace FenraTo.Import
                                     incFiller5 = tmpRead[23].Trim() == string.Empty ? 0 : Convert.ToInt32(tmpRead[23]),
                                     icproductindicator = tmpRead[24].Trim() == string.Empty ? 0 : Convert.ToInt32(tmpRead[24]),
                                     icentryindicator = tmpRead[25].Trim() == string.Empty ? 1 : Convert.ToInt32(tmpRead[25]),
-                                    incFiller6 = tmpRead[26].Trim() == string.Empty ? 0 : Convert.ToInt32(tmpRead[26]),
+                                    incFiller6 = Convert.ToString(tmpRead[26].Trim() == string.Empty ? 0 : Convert.ToInt32(tmpRead[26])),
                                     lnSubProductcode = tmpRead[27].Trim() == string.Empty ? 0 : Convert.ToInt32(tmpRead[27]),
                                     ModeofTransfer = tmpRead[28],
                                     icstatus = Status,

@@ -518,7 +518,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             }
 
             _SystemSupportProxy.getClientmasterdetailsCompleted += new EventHandler<getClientmasterdetailsCompletedEventArgs>(_SystemSupportProxy_getClientmasterdetailsCompleted);
-            _SystemSupportProxy.getClientmasterdetailsAsync(objSett.CEXCHANGE, obj.CCLIENTCODE, obj.NPRODUCTCODE, obj.CCLIENTGIVDEPOSITORY, dtpHoldUpDt.DateTime, RowId);
+            _SystemSupportProxy.getClientmasterdetailsAsync(objSett.CEXCHANGE, obj.CCLIENTCODE, Convert.ToInt32(obj.NPRODUCTCODE), obj.CCLIENTGIVDEPOSITORY, dtpHoldUpDt.DateTime, RowId);
             IsLoading = true;
         }
 
