@@ -518,7 +518,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             }
 
             _SystemSupportProxy.getClientmasterdetailsCompleted += new EventHandler<getClientmasterdetailsCompletedEventArgs>(_SystemSupportProxy_getClientmasterdetailsCompleted);
-            _SystemSupportProxy.getClientmasterdetailsAsync(objSett.CEXCHANGE, obj.CCLIENTCODE, obj.NPRODUCTCODE, obj.CCLIENTGIVDEPOSITORY, dtpHoldUpDt.DateTime, RowId);
+            _SystemSupportProxy.getClientmasterdetailsAsync(objSett.CEXCHANGE, obj.CCLIENTCODE, Convert.ToInt32(obj.NPRODUCTCODE), obj.CCLIENTGIVDEPOSITORY, dtpHoldUpDt.DateTime, RowId);
             IsLoading = true;
         }
 
@@ -1321,7 +1321,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 fileStream = vFileInfo.OpenRead();
 
                 UploadProgressBar.Items.Add(new ItemInfo(vFileInfo.Name, fileStream));
-                UploadProgressBar.WebHandlerUri = new Uri(((App)Application.Current).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
+                UploadProgressBar.WebHandlerUri = new Uri(((FenraTo.App)Application.Current).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
                 UploadProgressBar.UploadError += new EventHandler<UploadErrorEventArgs>(UploadProgressBar_UploadError);
                 UploadProgressBar.FileUploadCompleted += new EventHandler<UploadItemEventArgs>(UploadProgressBar_FileUploadCompleted);
                 UploadProgressBar.Visibility = System.Windows.Visibility.Visible;
