@@ -13,6 +13,7 @@ using System.ComponentModel;
 using FenraTo.AddonProxy;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.LayoutControl;
+using SolvoRa.Report.Report.MISReports;
 
 namespace FenraTo.MISReports
 {

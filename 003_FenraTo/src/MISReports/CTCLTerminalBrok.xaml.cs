@@ -908,7 +908,7 @@ namespace FenraTo.MISReports
         void CheckRole()
         {
             mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-            mOptionHistory.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+            mOptionHistory.GetRolesDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
             // Rights are checked under the key CHANGEPAYREQSTATUS, the same key given to the Save
             // shortcut entry.
             mOptionHistory.GetRolesDetailsAsync("CHANGEPAYREQSTATUS", "", "");
@@ -1465,7 +1465,7 @@ namespace FenraTo.MISReports
             {
                 IsLoading = true;
                 objQuanevo = ServiceFactory.CreateQuanevoDataClient();
-                objQuanevo.getSettlementDetailsCompleted += new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+                objQuanevo.getSettlementDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
                 // Settlements are requested for the date picked in dtTransaction. The other
                 // arguments are fixed values.
                 objQuanevo.getSettlementDetailsAsync(0, 9, string.Empty, string.Empty, 0, dtTransaction.DateTime, string.Empty, false);

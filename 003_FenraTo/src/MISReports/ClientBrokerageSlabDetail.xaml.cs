@@ -18,6 +18,7 @@ using DevExpress.Xpf.Grid;
 using DevExpress.Xpf.Editors;
 using System.Globalization;
 using System.Reflection;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.MISReports
 {

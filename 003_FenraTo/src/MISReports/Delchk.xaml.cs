@@ -20,6 +20,7 @@ using System.Windows.Input;
 using FenraTo.MasterProxy;
 using System.ComponentModel;
 using System.Windows.Threading;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.MISReports
 {

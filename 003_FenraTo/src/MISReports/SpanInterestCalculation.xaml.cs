@@ -368,7 +368,7 @@ namespace FenraTo.MISReports
 
 
                 objMainReport = ServiceFactory.CreateMainReportsClient();
-                objMainReport.getClientListCompleted += new EventHandler<getClientListCompletedEventArgs>(objMainReport_getClientListCompleted);
+                objMainReport.getClientListCompleted += new EventHandler<FenraTo.MainReportProxy.getClientListCompletedEventArgs>(objMainReport_getClientListCompleted);
                 objMainReport.getClientListAsync();
 
                 mClient = ServiceFactory.CreateAddonServiceClient();
@@ -497,7 +497,7 @@ namespace FenraTo.MISReports
                     }
                     _ReportDataProxy = ServiceFactory.CreateMyReportsClient();
                     IsLoading = true;
-                    _ReportDataProxy.SpaninterestcalculationCSVCompleted += new EventHandler<SpaninterestcalculationCSVCompletedEventArgs>(_ReportDataProxy_SpaninterestcalculationCSVCompleted);
+                    _ReportDataProxy.SpaninterestcalculationCSVCompleted += new EventHandler<FenraTo.ReportDataProxy.SpaninterestcalculationCSVCompletedEventArgs>(_ReportDataProxy_SpaninterestcalculationCSVCompleted);
                     _ReportDataProxy.SpaninterestcalculationCSVAsync(CsvFileName);
                     // The call is async, so the loading flag is cleared again in the completed
                     // handler as well.
@@ -1160,7 +1160,7 @@ namespace FenraTo.MISReports
         void _ReportDataProxy_SpaninterestcalculationCSVCompleted(object sender, FenraTo.ReportDataProxy.SpaninterestcalculationCSVCompletedEventArgs e)
         {
             this.IsLoading = false;
-            _ReportDataProxy.SpaninterestcalculationCSVCompleted -= new EventHandler<SpaninterestcalculationCSVCompletedEventArgs>(_ReportDataProxy_SpaninterestcalculationCSVCompleted);
+            _ReportDataProxy.SpaninterestcalculationCSVCompleted -= new EventHandler<FenraTo.ReportDataProxy.SpaninterestcalculationCSVCompletedEventArgs>(_ReportDataProxy_SpaninterestcalculationCSVCompleted);
 
             if (DeCompressor.ErrorHandle(e.Error))
             {
@@ -1465,7 +1465,7 @@ namespace FenraTo.MISReports
         /// </summary>
         void objMainReport_getClientlisttableCompleted(object sender, FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs e)
         {
-            objMainReport.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
+            objMainReport.getClientlisttableCompleted -= new EventHandler<FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
             IsLoading = false;
             frmSearch.GridControl.ShowLoadingPanel = false;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out _listAccounts, false))
@@ -1582,7 +1582,7 @@ namespace FenraTo.MISReports
                 if (lcFilter == "All") tcMainstring = new StringBuilder();
                 frmSearch.GridControl.ShowLoadingPanel = true;
                 objMainReport = ServiceFactory.CreateMainReportsClient();
-                objMainReport.getClientlisttableCompleted += new EventHandler<getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
+                objMainReport.getClientlisttableCompleted += new EventHandler<FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
                 objMainReport.getClientlisttableAsync(18, 0, "", "FIBSACCT", tcMainstring.ToString(), "", "Oracle", "Search");
             }
             catch (Exception ex)
@@ -1614,14 +1614,14 @@ namespace FenraTo.MISReports
                 _ReportDataProxy.Abort();
                 _ReportDataProxy.SpaninterestcalculationCompleted -= new EventHandler<SpaninterestcalculationCompletedEventArgs>(_ReportDataProxy_SpaninterestcalculationCompleted);
                 _ReportDataProxy.GetSpaninterestcalculationPDFCompleted -= new EventHandler<GetSpaninterestcalculationPDFCompletedEventArgs>(_ReportDataProxy_GetSpaninterestcalculationPDFCompleted);
-                _ReportDataProxy.SpaninterestcalculationCSVCompleted -= new EventHandler<SpaninterestcalculationCSVCompletedEventArgs>(_ReportDataProxy_SpaninterestcalculationCSVCompleted);
+                _ReportDataProxy.SpaninterestcalculationCSVCompleted -= new EventHandler<FenraTo.ReportDataProxy.SpaninterestcalculationCSVCompletedEventArgs>(_ReportDataProxy_SpaninterestcalculationCSVCompleted);
                 _ReportDataProxy = null;
             }
 
             if (objMainReport != null)
             {
                 objMainReport.Abort();
-                objMainReport.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
+                objMainReport.getClientlisttableCompleted -= new EventHandler<FenraTo.MainReportProxy.getClientlisttableCompletedEventArgs>(objMainReport_getClientlisttableCompleted);
                 objMainReport.getClientListCompleted -= new EventHandler<FenraTo.MainReportProxy.getClientListCompletedEventArgs>(objMainReport_getClientListCompleted);
                 objMainReport.JvParamListCompleted -= new EventHandler<JvParamListCompletedEventArgs>(_mClient_JvParamListCompleted);
                 objMainReport = null;

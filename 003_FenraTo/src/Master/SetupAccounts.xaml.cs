@@ -1119,7 +1119,7 @@ namespace FenraTo.Master
         void mDos_GetDosSetupAccountsCompleted(object sender, FenraTo.ReportDataProxy.GetDosSetupAccountsMasterCompletedEventArgs e)
         {
             IsLoading = false;
-            mDos.GetDosSetupAccountsMasterCompleted -= new EventHandler<GetDosSetupAccountsMasterCompletedEventArgs>(mDos_GetDosSetupAccountsCompleted);
+            mDos.GetDosSetupAccountsMasterCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetDosSetupAccountsMasterCompletedEventArgs>(mDos_GetDosSetupAccountsCompleted);
 
             if (e.UserState.Equals("Window Preview"))
             {

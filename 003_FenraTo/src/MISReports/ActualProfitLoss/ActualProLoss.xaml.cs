@@ -25,6 +25,7 @@ using FenraTo.AddonProxy;
 using FenraTo.LDErrorWriter;
 using TalteTra;
 using System.Windows.Threading;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.MISReports.ActualProfitLoss
 {

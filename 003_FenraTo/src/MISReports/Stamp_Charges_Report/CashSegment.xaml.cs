@@ -19,6 +19,7 @@ using FenraTo.ReportDataProxy;
 using Model;
 using FenraTo.MainReport;
 using System.Globalization;
+using SolvoRa.Report.Report.MISReports.StampChargesReport;
 #endregion
 
 namespace FenraTo.MISReports.Stamp_Charges_Report {

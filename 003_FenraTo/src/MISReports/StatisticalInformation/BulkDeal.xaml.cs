@@ -172,7 +172,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             if (tcAction == "Refresh")
             {
                 this.grConBulkDeal.ItemsSource = null;
-                mClient.getBulkdealdetailsCompleted += new EventHandler<getBulkdealdetailsCompletedEventArgs>(mClient_getBulkdealdetailsCompleted);
+                mClient.getBulkdealdetailsCompleted += new EventHandler<FenraTo.MISReportProxy.getBulkdealdetailsCompletedEventArgs>(mClient_getBulkdealdetailsCompleted);
                 mClient.getBulkdealdetailsAsync(this.CashSettleFilter, Convert.ToDouble(txtBulkPerc.Text), "", "");
             }
             else
@@ -350,7 +350,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         void mClient_getBulkdealdetailsCompleted(object sender, FenraTo.MISReportProxy.getBulkdealdetailsCompletedEventArgs e)
         {
             base.IsLoading = false;
-            mClient.getBulkdealdetailsCompleted -= new EventHandler<getBulkdealdetailsCompletedEventArgs>(mClient_getBulkdealdetailsCompleted);
+            mClient.getBulkdealdetailsCompleted -= new EventHandler<FenraTo.MISReportProxy.getBulkdealdetailsCompletedEventArgs>(mClient_getBulkdealdetailsCompleted);
             if (DeCompressor.ErrorHandle(e.Error, "Error", deTranDate))
             {
                 if (DeCompressor.Execute(e.Result, out lstDetails))
@@ -587,7 +587,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 mClient.Abort();
                 mClient.BulkExportCompleted -= new EventHandler<BulkExportCompletedEventArgs>(mClient_BulkExportCompleted);
                 mClient.CreateBulkZipCompleted -= new EventHandler<CreateBulkZipCompletedEventArgs>(mClient_CreateBulkZipCompleted);
-                mClient.getBulkdealdetailsCompleted -= new EventHandler<getBulkdealdetailsCompletedEventArgs>(mClient_getBulkdealdetailsCompleted);
+                mClient.getBulkdealdetailsCompleted -= new EventHandler<FenraTo.MISReportProxy.getBulkdealdetailsCompletedEventArgs>(mClient_getBulkdealdetailsCompleted);
                 mClient.getExchangeOfDateCompleted -= new EventHandler<getExchangeOfDateCompletedEventArgs>(mClient_getExchangeOfDateCompleted);
                 mClient = null;
             }

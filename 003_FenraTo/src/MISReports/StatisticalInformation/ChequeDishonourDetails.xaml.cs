@@ -30,6 +30,7 @@ using FenraTo.ReportDataProxy;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Controls;
 using DevExpress.Office.Utilities;
+using SolvoRa.Report.Report.MISReports;
 
 namespace FenraTo.MISReports.StatisticalInformation
 {

@@ -30,6 +30,7 @@ using FenraTo.DayToDayProxy;
 using DevExpress.Xpf.Controls;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Editors.Settings;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.MISReports.StatisticalInformation
 {
@@ -361,7 +362,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                     string lcMarginType = ""; string lcReportType = "";
                     int lnSortType = 0;
                     IsLoading = true;
-                    mClient.getDosSaudaregisterCompleted += new EventHandler<getDosSaudaregisterCompletedEventArgs>(mClient_getDosSaudaregisterCompleted);
+                    mClient.getDosSaudaregisterCompleted += new EventHandler<FenraTo.MainReportProxy.getDosSaudaregisterCompletedEventArgs>(mClient_getDosSaudaregisterCompleted);
                     mClient.getDosSaudaregisterAsync(lnOptionType, lcPrintStatus, lcMarginType, dtFromdate.DateTime, lcPrintTodate, lcReportType, _PrintOptionsSC.OutputIndex, lnCopies, _PrintOptionsSC.cFileName, OptionName, lnSortType, lnCount, null);
                 }
                 IsLoading = true;
@@ -380,7 +381,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                     string lcMarginType = ""; string lcReportType = "";
                     int lnSortType = 0;
                     IsLoading = true;
-                    mClient.getDosSaudaregisterCompleted += new EventHandler<getDosSaudaregisterCompletedEventArgs>(mClient_getDosSaudaregisterCompleted);
+                    mClient.getDosSaudaregisterCompleted += new EventHandler<FenraTo.MainReportProxy.getDosSaudaregisterCompletedEventArgs>(mClient_getDosSaudaregisterCompleted);
                     mClient.getDosSaudaregisterAsync(lnOptionType, lcPrintStatus, lcMarginType, dtFromdate.DateTime, lcPrintTodate, lcReportType, _PrintOptionsSC.OutputIndex, lnCopies, _PrintOptionsSC.cFileName, OptionName, lnSortType, lnCount, null);
                 }
                 IsLoading = true;
@@ -396,7 +397,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             try
             {
                 IsLoading = false;
-                mClient.getDosSaudaregisterCompleted -= new EventHandler<getDosSaudaregisterCompletedEventArgs>(mClient_getDosSaudaregisterCompleted);
+                mClient.getDosSaudaregisterCompleted -= new EventHandler<FenraTo.MainReportProxy.getDosSaudaregisterCompletedEventArgs>(mClient_getDosSaudaregisterCompleted);
                 // An error only shows a message; execution continues and reading e.Result below
                 // then throws, which lands in the catch and is logged.
                 if (e.Error != null)
@@ -606,7 +607,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         void CheckRole()
         {
             mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-            mOptionHistory.GetRolesDetailsCompleted += new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+            mOptionHistory.GetRolesDetailsCompleted += new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
             if (OptionName == "brexpindfl2914")
                 mOptionHistory.GetRolesDetailsAsync("BTSTINFO", "", "", null);
             else
@@ -615,7 +616,7 @@ namespace FenraTo.MISReports.StatisticalInformation
 
         void mOptionHistory_GetRolesDetailsCompleted(object sender, FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
-            mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+            mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
             if (e.Error != null) 
                 MessageHelper.Show(e.Error);
             else if (e.Result != null && e.Result.Count > 0)
@@ -1502,7 +1503,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             if (mOptionHistory != null)
             {
                 mOptionHistory.Abort();
-                mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+                mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
                 mOptionHistory = null;
             }
             grClientOpeningDate.ItemsSource = null;

@@ -23,6 +23,7 @@ using Microsoft.Win32;
 using Model;
 using FenraTo.LDErrorWriter;
 using DevExpress.Printing;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.MISReports.StatisticalInformation
 {
@@ -595,7 +596,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                     mOptionHistory.OptionHistory("MIS Report", "Client Statistical Information-Dormant Account -Print Click", 1543);
 
                     objService = ServiceFactory.CreateMyReportsClient();
-                    objService.getDormantaccountdetailsCompleted += new EventHandler<getDormantaccountdetailsCompletedEventArgs>(objService_getDormantaccountdetailsCompleted);
+                    objService.getDormantaccountdetailsCompleted += new EventHandler<FenraTo.ReportDataProxy.getDormantaccountdetailsCompletedEventArgs>(objService_getDormantaccountdetailsCompleted);
                     // The print path goes through objService rather than mClient and passes
                     // OptionType plus "|Window Preview" as one pipe-joined string. The result is
                     // handled in objService_getDormantaccountdetailsCompleted, which opens the
@@ -625,7 +626,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                             else
                                 tldormant = false;
 
-                            mClient.getDormantaccountdetailsCompleted += new EventHandler<getDormantaccountdetailsCompletedEventArgs>(mClient_getDormantaccountdetailsCompleted);
+                            mClient.getDormantaccountdetailsCompleted += new EventHandler<FenraTo.MISReportProxy.getDormantaccountdetailsCompletedEventArgs>(mClient_getDormantaccountdetailsCompleted);
                             mClient.getDormantaccountdetailsAsync(ldTrnDate, Convert.ToInt32(txtNoOfDays.Text), Convert.ToInt32(chkIncludePrevYear.IsChecked), OptionType, tldormant);
                         }
                         else
@@ -636,7 +637,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                     }
                     else
                     {
-                        mClient.getDormantaccountdetailsCompleted += new EventHandler<getDormantaccountdetailsCompletedEventArgs>(mClient_getDormantaccountdetailsCompleted);
+                        mClient.getDormantaccountdetailsCompleted += new EventHandler<FenraTo.MISReportProxy.getDormantaccountdetailsCompletedEventArgs>(mClient_getDormantaccountdetailsCompleted);
                         mClient.getDormantaccountdetailsAsync(ldTrnDate, Convert.ToInt32(txtNoOfDays.Text), Convert.ToInt32(chkIncludePrevYear.IsChecked), OptionType, false);
                     }
                 }
@@ -699,7 +700,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         {
             IsLoading = false;
 
-            objService.getDormantaccountdetailsCompleted -= new EventHandler<getDormantaccountdetailsCompletedEventArgs>(objService_getDormantaccountdetailsCompleted);
+            objService.getDormantaccountdetailsCompleted -= new EventHandler<FenraTo.ReportDataProxy.getDormantaccountdetailsCompletedEventArgs>(objService_getDormantaccountdetailsCompleted);
 
             if (e.Error != null)
                 MessageHelper.Show("No Data Found");
@@ -748,7 +749,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         private void mClient_getDormantaccountdetailsCompleted(object sender, FenraTo.MISReportProxy.getDormantaccountdetailsCompletedEventArgs e)
         {
             IsLoading = false;
-            mClient.getDormantaccountdetailsCompleted -= new EventHandler<getDormantaccountdetailsCompletedEventArgs>(mClient_getDormantaccountdetailsCompleted);
+            mClient.getDormantaccountdetailsCompleted -= new EventHandler<FenraTo.MISReportProxy.getDormantaccountdetailsCompletedEventArgs>(mClient_getDormantaccountdetailsCompleted);
 
             // Execute writes lstDetails through an out argument before Count is checked. An empty
             // result therefore still replaces the list that the print path later binds in

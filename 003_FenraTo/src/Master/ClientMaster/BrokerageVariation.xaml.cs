@@ -1082,7 +1082,7 @@ namespace FenraTo.Master.ClientMaster
         private void _proxymis_getExchangeDetailsWithBookTypeCompleted(object sender, FenraTo.MISReportProxy.getExchangeDetailsWithBookTypeCompletedEventArgs e)
         {
             IsLoading = false;
-            _proxymis.getExchangeDetailsWithBookTypeCompleted -= new EventHandler<getExchangeDetailsWithBookTypeCompletedEventArgs>(_proxymis_getExchangeDetailsWithBookTypeCompleted);
+            _proxymis.getExchangeDetailsWithBookTypeCompleted -= new EventHandler<FenraTo.MISReportProxy.getExchangeDetailsWithBookTypeCompletedEventArgs>(_proxymis_getExchangeDetailsWithBookTypeCompleted);
             try
             {
                 // Index 1 of the container holds the exchange segment and book type rows; index 0
@@ -1168,7 +1168,7 @@ namespace FenraTo.Master.ClientMaster
                 // Each proxy is aborted before its handlers are removed, so a late reply cannot
                 // reach a control that is already cleared.
                 _proxymis.Abort();
-                _proxymis.getExchangeDetailsWithBookTypeCompleted -= new EventHandler<getExchangeDetailsWithBookTypeCompletedEventArgs>(_proxymis_getExchangeDetailsWithBookTypeCompleted);
+                _proxymis.getExchangeDetailsWithBookTypeCompleted -= new EventHandler<FenraTo.MISReportProxy.getExchangeDetailsWithBookTypeCompletedEventArgs>(_proxymis_getExchangeDetailsWithBookTypeCompleted);
             }
             _proxymis = null;
 
@@ -1182,7 +1182,7 @@ namespace FenraTo.Master.ClientMaster
             if (_proxyaddon != null)
             {
                 _proxyaddon.Abort();
-                _proxyaddon.getClientlisttableCompleted -= new EventHandler<getClientlisttableCompletedEventArgs>(_proxyaddon_getClientlisttableCompleted);
+                _proxyaddon.getClientlisttableCompleted -= new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(_proxyaddon_getClientlisttableCompleted);
             }
             _proxyaddon = null;
 

@@ -27,6 +27,7 @@ using System.Windows.Input;
 using DevExpress.Data;
 using System.Reflection;
 using ButtonType = AppControls.ButtonType;
+using FenraTo.Web.Reports.Master.CompanyMaster;
 #endregion
 
 namespace FenraTo.Master.CompanyMaster

@@ -567,7 +567,7 @@ namespace FenraTo.Master.FirmIncorporation
       
         void mDos_GetDosOptionWriterBrokerageCompleted(object sender, FenraTo.ReportDataProxy.GetDosOptionWriterBrokerageCompletedEventArgs e)
         {
-            mDos.GetDosOptionWriterBrokerageCompleted -= new EventHandler<GetDosOptionWriterBrokerageCompletedEventArgs>(mDos_GetDosOptionWriterBrokerageCompleted);
+            mDos.GetDosOptionWriterBrokerageCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetDosOptionWriterBrokerageCompletedEventArgs>(mDos_GetDosOptionWriterBrokerageCompleted);
             IsLoading = false;
             // UserState holds the output name passed as the last argument of the report request,
             // which picks the branch taken here.

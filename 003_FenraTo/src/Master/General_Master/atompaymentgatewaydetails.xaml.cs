@@ -680,13 +680,13 @@ namespace FenraTo.Master.General_Master
             }
             if (loImport != null)
             {
-                loImport.getExchangeMasterCompleted -= new EventHandler<getExchangeMasterCompletedEventArgs>(loImport_getExchangeMasterCompleted);
+                loImport.getExchangeMasterCompleted -= new EventHandler<FenraTo.ImportProxy.getExchangeMasterCompletedEventArgs>(loImport_getExchangeMasterCompleted);
                 loImport.Abort();
                 loImport = null;
             }
             if (_AddonProxy != null)
             {
-                _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+                _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
                 _AddonProxy.Abort();
                 _AddonProxy = null;
             }

@@ -14,6 +14,7 @@ using System.IO;
 using DevExpress.Xpf.Grid;
 using System.Windows.Controls;
 using Xceed.Wpf.Toolkit;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
 {

@@ -12,6 +12,7 @@ using DevExpress.Xpf.Printing;
 using FenraTo.ReportDataProxy;
 using DevExpress.Xpf.Editors;
 using DevExpress.Xpf.Grid.TreeList;
+using SolvoRa.Report.Report.CrossMonthComparision;
 #endregion
 
 namespace FenraTo.MISReports.Branch_H.OBrokerageCompare

@@ -19,6 +19,7 @@ using FenraTo;
 using FenraTo.ReportDataProxy;
 using System.Windows.Controls.Primitives;
 using DevExpress.DocumentServices.ServiceModel.Client;
+using FenraTo.Web.Reports;
 
 #endregion
 

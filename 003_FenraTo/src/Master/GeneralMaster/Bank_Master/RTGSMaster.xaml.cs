@@ -22,6 +22,7 @@ using FenraTo.MasterProxy;
 using Model;
 using DevExpress.Xpf.Grid.Printing;
 using Xceed.Wpf.Toolkit;
+using FenraTo.Web.Reports.Master.GeneralMaster.BankMaster;
 
 
 #endregion
