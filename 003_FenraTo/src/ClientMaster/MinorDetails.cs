@@ -35,7 +35,7 @@ namespace FenraTo.ClientMaster
         {
             List<ListContainer> obList = null;
             IsLoading = false;
-            if (e.Error.ErrorHandle() && e.Result.Execute(out obList))
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out obList))
             {
                 cbcnomineeprefix2.ItemsSource = cbcnomineeprefix.ItemsSource = cbcnomineeprefix3.ItemsSource = _static.Prefix;
                 cbcnomineeprefix.DisplayMember = "DisplayMember";
@@ -366,7 +366,7 @@ namespace FenraTo.ClientMaster
         {
             List<ListContainer> obList = null;
             IsLoading = false;
-            if (e.Error.ErrorHandle() && e.Result.Execute(out obList))
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out obList))
             {
                 // Result slots 0 to 5 hold nominee 1, guardian 1, nominee 2, guardian 2, nominee 3
                 // and guardian 3. In each slot only the first row is used, and an empty slot keeps

@@ -97,7 +97,7 @@ namespace FenraTo.DraleVik
             // when nothing is ticked.
             loWebAddonSrv = ServiceFactory.CreateAddonServiceClient();
             loWebAddonSrv.OptionHistoryCompleted += new EventHandler<AsyncCompletedEventArgs>(loWebAddonSrv_OptionHistoryCompleted);
-            loWebAddonSrv.OptionHistoryAsync("PersonalAddonII", "Digital Contract View - Save Click", (long)Addons.LBTDigitalContractView);
+            loWebAddonSrv.OptionHistoryAsync("PersonalAddonII", "Digital Contract View - Save Click", 2187);
 
             // Only rows with NSelect set are sent. If none are ticked, no save request is made and
             // no loading state is shown.
@@ -120,7 +120,7 @@ namespace FenraTo.DraleVik
             loWebAddonSrv.OptionHistoryCompleted += new EventHandler<AsyncCompletedEventArgs>(loWebAddonSrv_OptionHistoryCompleted);
             loWebAddonSrv.OptionHistoryAsync("PersonalAddonII", "Digital Contract View - Start Dat : " + dtpStart.DateTime.ToString("dd/MM/yyyy")
                 + " - End Date : " + dtpEnd.DateTime.ToString("dd/MM/yyyy")
-                + " - Ok Click", (long)Addons.LBTDigitalContractView);
+                + " - Ok Click", 2187);
 
             // The log entry has already been sent, so a rejected date range is still recorded.
             if (!Helper.DateCheck(dtpStart, dtpEnd, CurrentCompany.GlobalStartdate, CurrentCompany.GlobalEnddate, null, true)) return;
@@ -138,7 +138,7 @@ namespace FenraTo.DraleVik
             loWebAddonSrv.OptionHistoryCompleted += new EventHandler<AsyncCompletedEventArgs>(loWebAddonSrv_OptionHistoryCompleted);
             loWebAddonSrv.OptionHistoryAsync("PersonalAddonII", "Digital Contract View - Start Dat : " + dtpStart.DateTime.ToString("dd/MM/yyyy")
                 + " - End Date : " + dtpEnd.DateTime.ToString("dd/MM/yyyy")
-                + " - Refresh Click", (long)Addons.LBTDigitalContractView);
+                + " - Refresh Click", 2187);
 
             // Regeneration works on the single contract shown in the lookup, not on the ticked
             // set.

@@ -56,7 +56,7 @@ namespace FenraTo.GeneralUtilities
         FenraTo.AddonProxy.AddonServiceClient loSrv = null;
         FenraTo.MISReportProxy.MISReportsServiceClient proxy = null;
         FenraTo.MainReportProxy.MainReportsServiceClient loWebSrv = null;
-        private App app = (App)System.Windows.Application.Current;
+        private FenraTo.App app = (FenraTo.App)System.Windows.Application.Current;
         private Microsoft.Win32.OpenFileDialog objDialog = null;
         UploadControl UploadVar2 = null;
 
@@ -141,7 +141,7 @@ namespace FenraTo.GeneralUtilities
             // "/service1.svc" suffix for "/Handler/ImportHairCut.ashx". An address ending in
             // ".../app/service1.svc" becomes ".../app/Handler/ImportHairCut.ashx". An address
             // without that suffix is used unchanged.
-            UploadProgressBar.WebHandlerUri = new Uri(((App)System.Windows.Application.Current).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
+            UploadProgressBar.WebHandlerUri = new Uri(((FenraTo.App)System.Windows.Application.Current).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
             // A new error handler is attached on every upload to this control.
             UploadProgressBar.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(UploadProgressBar_UploadError);
             // The chosen file's short name (without the folder) is written into the File Import

@@ -40,7 +40,7 @@ namespace FenraTo.GeneralUtilities
         private Uploader oUploader;
         private MISReportsServiceClient mProxy = null;
         private AddonServiceClient _AddonProxy = null;
-        private App app = (App)Application.Current;
+        private FenraTo.App app = (FenraTo.App)Application.Current;
 
         /// <summary>
         /// Actions are wired before the role check so the Save button exists when the role reply

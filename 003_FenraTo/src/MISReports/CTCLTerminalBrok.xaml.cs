@@ -1562,7 +1562,7 @@ namespace FenraTo.MISReports
 
                         loMISProxy = ServiceFactory.CreateMISReportsClient();
                         loMISProxy.SaveChangePymtReqStatusCompleted += new EventHandler<SaveChangePymtReqStatusCompletedEventArgs>(loMISProxy_SaveChangePymtReqStatusCompleted);
-                        loMISProxy.SaveChangePymtReqStatusAsync(lcData);
+                        loMISProxy.SaveChangePymtReqStatusAsync(lcData, string.Empty);
 
                         EnableDisable(false);
                     }

@@ -894,13 +894,13 @@ namespace FenraTo.MISReports
                     switch (_ReportData.OptOption)
                     {
                         case 0:
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintType.File);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 1);
                             break;
                         case 1:
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintType.Zip);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 2);
                             break;
                         case 3:
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintType.Text);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 4);
                             break;
                         default:
                             myFlipper.StopTimer();

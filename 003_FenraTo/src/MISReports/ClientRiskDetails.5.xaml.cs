@@ -306,7 +306,7 @@ namespace FenraTo.MISReports
                 // relative to the working directory under TrdOprClientLib.
                 fileName = mServiceRef.InsertClientRiskTemplateStream(compressByte, CurrCRUDState, fileName);
                 FileStream sr = new FileStream(@"TrdOprClientLib\" + fileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite);
-                ArrayList arrLst = Client.Deserialize(sr) as ArrayList;
+                ArrayList arrLst = ServerSerialization.Client.Deserialize(sr) as ArrayList;
                 // Only element 0 of the deserialized list is passed, together with the detail
                 // string built in SaveClick.
                 mServiceRef.SaveClientRiskTemplate_LastNew(

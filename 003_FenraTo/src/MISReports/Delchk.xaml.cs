@@ -866,7 +866,7 @@ namespace FenraTo.MISReports
 			this.isbillgendelchk = true;
 			this.navCrud.EnableButton(ButtonType.ExportToExcel, false);
 			this.dtxtTransactionDate.DateTime = tdTransDate;
-			this.leExchBookType.ShowTemplate = AppControls.MyLookUp.TemplateList.ExchBookTypeSettlement;
+			this.leExchBookType.ShowTemplate = AppControls.MyLookUp.TemplateList.ExchBookSettle;
 			this.leExchBookType.ItemsSource = _listBillDataGenerationEntity;
 			this._listSettlementEntity = _listBillDataGenerationEntity;
 			this._listSettlementEntity = (from x in this._listSettlementEntity

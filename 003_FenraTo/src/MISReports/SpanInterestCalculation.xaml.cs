@@ -1165,7 +1165,7 @@ namespace FenraTo.MISReports
             if (DeCompressor.ErrorHandle(e.Error))
             {
                 ConfirmationWindow MyPopUpWin = new ConfirmationWindow("Would you Wish To Download the Csv file ?", "Confirmation Window");
-                MyPopUpWin.WorkDone += new ConfirmationWindow.WorkDoneEventHandler(delegate(bool paraFlag)
+                MyPopUpWin.WorkDone += new FenraTo.Common.ConfirmationWindow.WorkDoneEventHandler(delegate(bool paraFlag)
                 {
                     if (paraFlag)
                     {

@@ -184,7 +184,7 @@ namespace FenraTo.PersonalAddonII
                             // Cash|FY|0102|05/03/2024|09:30:00|05/03/2024|18:00:00|15|/in".
                             // Because fields are split on "|", a value that contains "|" would
                             // shift every later field.
-                            url = lcOptName + "|" + this.CurrentCompany.FinancialYear + "|" + this.CurrentCompany.Firmnumber
+                            url = lcOptName + "|" + FenraTo.CurrentCompany.FinancialYear + "|" + FenraTo.CurrentCompany.Firmnumber
                             + "|" + _lcjobStartdate.ToString("dd/MM/yyyy") + "|" + lcJobStartTime + "|" + _lcjobEndDate.ToString("dd/MM/yyyy") + "|"
                             + lcjobEndTime + "|" + lcjobinterval + "|" + lcFileLocation;
                             url = lcJobUrl + url;

@@ -217,7 +217,7 @@ namespace FenraTo.iTrade
             ClearControls();
             EnabledControls(false);
             grdClScriptAddMar.ItemsSource = null;
-            txtClientCode.SetToolTip("Press F2 to Enter Client Code");
+            DevExpress.Xpf.Core.FrameworkElementExtensions.SetToolTip(txtClientCode, "Press F2 to Enter Client Code");
             
             Dispatcher.BeginInvoke(() =>
             {

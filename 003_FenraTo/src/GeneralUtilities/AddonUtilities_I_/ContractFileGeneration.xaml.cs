@@ -951,7 +951,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             IsLoading = false;
             mClient.GetClientCompleted -= new EventHandler<GetClientCompletedEventArgs>(mClient_GetClientCompleted);
             lstClient = new List<ContractFileGenerationSc>();
-            if (DeCompressor.ErrorHandle(e.Error, lcError: "", parControl: deStartDate))
+            if (DeCompressor.ErrorHandle(e.Error, "", deStartDate))
             {
                 if (DeCompressor.Execute(e.Result, out lstClient, true))
                 {
@@ -973,7 +973,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             {
                 if (e.Error == null)
                 {
-                    if (DeCompressor.ErrorHandle(e.Error, parControl: cboExchangeBooktype))
+                    if (DeCompressor.ErrorHandle(e.Error, "", cboExchangeBooktype))
                     {
                         if (DeCompressor.Execute(e.Result, out lstSettlement, true))
                         {
@@ -1028,7 +1028,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                 datPath = e.datPath.ToString();
                 var isEmail = cboSelectionCriteria.Text.Contains("Original Copy") ? 1 : 0;
                 MainTab.SelectedTabIndex = 1;
-                loCntrctLst = DeCompressor.Execute(lstStlemntMstr[0].ListItem);
+                loCntrctLst = DeCompressor.Execute<List<ContractFileGenerationSc>>(lstStlemntMstr[0].ListItem);
                 // The Count check runs before the null check, so a null list throws instead of
                 // being handled.
                 if (loCntrctLst.Count > 0 && loCntrctLst != null)
@@ -1330,7 +1330,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         {
             mClient.GetDateRangeCompleted -= new EventHandler<GetDateRangeCompletedEventArgs>(mClient_GetDateRangeCompleted);
             lstDate = new List<ContractFileGenerationSc>();
-            if (DeCompressor.ErrorHandle(e.Error, parControl: deStartDate))
+            if (DeCompressor.ErrorHandle(e.Error, "", deStartDate))
             {
                 if (DeCompressor.Execute(e.Result, out lstDate, true))
                 {
@@ -1348,7 +1348,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         private void mClient_getDerSettCompleted(object sender, getDerSettCompletedEventArgs e)
         {
             lstFinalSettle = new List<getSettlementMaster>();
-            if (DeCompressor.ErrorHandle(e.Error, parControl: cboExchangeBooktype))
+            if (DeCompressor.ErrorHandle(e.Error, "", cboExchangeBooktype))
             {
                 if (DeCompressor.Execute(e.Result, out lstFinalSettle, true))
                 {
@@ -1447,7 +1447,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             {
                 if (DeCompressor.Execute(e.Result, out lstStlemntMstr, true))
                 {
-                    loCntrctMast = DeCompressor.Execute(lstStlemntMstr[0].ListItem);
+                    loCntrctMast = DeCompressor.Execute<List<getContractClientMaster>>(lstStlemntMstr[0].ListItem);
                     // Rows are ordered by client name, then settlement, so the grid groups each
                     // client's settlements together.
                     loCntrctMast = loCntrctMast.OrderBy(x => x.CCLIENTNAME).ThenBy(x=>x.Settlement).ToList();

@@ -165,7 +165,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         public void OkClick()
         {
             tcXmlfile = "Unregistered";
-            byte[] Input = Client.Serialize(lstUnregistered);
+            byte[] Input = ServerSerialization.Client.Serialize(lstUnregistered);
             byte[] actual = DeCompressor.GetCompressedByteArray(Input);
             objUploader = new Uploader(tcXmlfile, actual);
             objUploader.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);

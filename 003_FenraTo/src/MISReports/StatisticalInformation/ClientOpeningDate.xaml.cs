@@ -1278,7 +1278,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 if (DeCompressor.ErrorHandle(e.Error) && e.UserState != null && e.UserState.ToString() == "brexpindfl2914Export")
                 {
                     ConfirmationWindow w = new ConfirmationWindow("Would you Wish To Download the Export file ?", "Confirmation Window");
-                    w.WorkDone += new ConfirmationWindow.WorkDoneEventHandler(delegate(bool paraFlag)
+                    w.WorkDone += new FenraTo.Common.ConfirmationWindow.WorkDoneEventHandler(delegate(bool paraFlag)
                     {
                         if (paraFlag == true)
                         {

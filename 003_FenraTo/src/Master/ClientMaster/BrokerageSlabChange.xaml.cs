@@ -706,7 +706,7 @@ namespace FenraTo.Master.ClientMaster
             Random r = new Random();
             string Pack_in_Path = string.Format("{0}{1}", r.Next(1, 1000000),
                 Convert.ToString(DateTime.UtcNow.TimeOfDay).Replace(":", "").Replace(".", "")) + ".txt";
-            mResult = Client.Serialize(mScheduledList);
+            mResult = ServerSerialization.Client.Serialize(mScheduledList);
             byte[] compBytes = DeCompressor.GetCompressedByteArray(mResult);
             oUploader = new Uploader(Pack_in_Path, compBytes);
             oUploader.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(oUploader_UploadError);

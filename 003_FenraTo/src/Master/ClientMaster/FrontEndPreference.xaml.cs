@@ -626,7 +626,7 @@ namespace FenraTo.Master.ClientMaster
             // runs on its own local client.
             _proxy.GetGlobalSelectionDetailsCompleted -= new EventHandler<MasterProxy.GetGlobalSelectionDetailsCompletedEventArgs>(webSrvice_GetGlobalSelectionDetailsCompleted);
             List<ListContainer> lstcontainer = new List<ListContainer>();
-            if (DeCompressor.ErrorHandle(e.Error, this.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, string.Empty) && DeCompressor.Execute<List<ListContainer>>(e.Result, out lstcontainer, true, this.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name))
+            if (DeCompressor.ErrorHandle(e.Error, this.GetType().Name) && DeCompressor.Execute<List<ListContainer>>(e.Result, out lstcontainer, true, this.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name))
             {
                 // The response is routed by user state; the list index in the container differs
                 // per kind (branch 0, family 1, sub-family 2, zone 3, region 4, dealer 8).
@@ -939,7 +939,7 @@ namespace FenraTo.Master.ClientMaster
             _proxy.InsertPreferenceDetailsCompleted -= new EventHandler<MasterProxy.InsertPreferenceDetailsCompletedEventArgs>(_proxy_InsertPreferenceDetailsCompleted);
             IsLoading = false;
             myOperation.CurrButtonState = ButtonType.Saved;
-            if (DeCompressor.ErrorHandle(e.Error, this.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, string.Empty))
+            if (DeCompressor.ErrorHandle(e.Error, this.GetType().Name))
             {
                 ResetForm();
                 MessageHelper.Show(e.Result.ToString(), "Completed");
@@ -960,7 +960,7 @@ namespace FenraTo.Master.ClientMaster
             // The result list is rebuilt from scratch on every fetch; RefreshDataAdd and addData
             // work from this list, so any rows edited earlier and not saved are dropped here.
             _listMarginDetailsResult = new List<ModFEPreferenceDetails>();
-            if (DeCompressor.ErrorHandle(e.Error, this.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, string.Empty))
+            if (DeCompressor.ErrorHandle(e.Error, this.GetType().Name))
             {
                 // Decompression of each zipped chunk runs off the UI thread; the grid is bound
                 // only through Dispatcher.BeginInvoke, after all chunks have been appended in
@@ -1055,7 +1055,7 @@ namespace FenraTo.Master.ClientMaster
             _proxy.GetGlobalSelectionDetailsCompleted +=new EventHandler<MasterProxy.GetGlobalSelectionDetailsCompletedEventArgs>(webSrvice_GetGlobalSelectionDetailsCompleted);
             _proxy.GetGlobalSelectionDetailsAsync("Branch", "Branch");
             List<ListContainer> lstContainer = new List<ListContainer>();
-            if (DeCompressor.ErrorHandle(e.Error, this.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, string.Empty) && DeCompressor.Execute<List<ListContainer>>(e.Result, out lstContainer, true, this.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name))
+            if (DeCompressor.ErrorHandle(e.Error, this.GetType().Name) && DeCompressor.Execute<List<ListContainer>>(e.Result, out lstContainer, true, this.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name))
             {
                 List<ModFtLookup> lstFrontendPref = DeCompressor.Execute<List<ModFtLookup>>(lstContainer[1].ListItem, this.GetType().Name);
                 // The first template row gives the starting values of the Preference group; an

@@ -383,7 +383,7 @@ namespace FenraTo.Master.CompanyGroupMaster
 
 
                     grdCourier.ItemsSource = null;
-                    Microsoft.Win32.OpenFileDialog mOpenFileDialog = new OpenFileDialog() { Filter = "(*.csv)|*.csv", Multiselect = false };
+                    Microsoft.Win32.OpenFileDialog mOpenFileDialog = new Microsoft.Win32.OpenFileDialog() { Filter = "(*.csv)|*.csv", Multiselect = false };
                     IsLoading = true;
                     if ((bool)mOpenFileDialog.ShowDialog())
                     {

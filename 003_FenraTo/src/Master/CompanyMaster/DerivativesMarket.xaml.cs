@@ -1083,7 +1083,7 @@ namespace FenraTo.Master.CompanyMaster
                 List<GetExchanges> lstLoc1 = DeCompressor.Execute<List<GetExchanges>>(listAdd[0].ListItem, "");
 
                 this.gcDerivativeCompany.ItemsSource = lstLoc1.OrderBy(p => p.EXCHANGES).ToList();
-                grVwCashCompany.View.CommitEditing();
+                gcDerivativeCompany.View.CommitEditing();
                 mobject = ServiceFactory.CreateMyReportsClient();
                 mobject.GetDerivativeMarketLoadCompleted += new EventHandler<GetDerivativeMarketLoadCompletedEventArgs>(mClient_GetDerivativeMarketLoadCompleted1);
                 mobject.GetDerivativeMarketLoadAsync(myPager._CurrRec, false, Convert.ToString(CurrCRUDState),"");

@@ -513,7 +513,7 @@ namespace FenraTo.Master.ExtraChargesMaster
             List<Model.modInstruCharges> Lst;
             // ErrorHandle deals with the service error first. Only on success is the compressed
             // result unpacked into Lst.
-            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out Lst, usingSilverlightCheckbox: true))
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out Lst, true))
             {
                 if (Lst.Count > 0)
                 {
@@ -571,7 +571,7 @@ namespace FenraTo.Master.ExtraChargesMaster
             IsLoading = false;
             _ProxyMaster.GetExchInstrAddCompleted -= _ProxyMaster_GetExchInstrAddCompleted;
             List<Model.ListContainer> Lst = null;
-            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out Lst, usingSilverlightCheckbox: true))
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out Lst, true))
             {
                 // The server returns the three lookup lists in a fixed order: 0 is exchanges, 1 is
                 // instrument types, 2 is charge codes.

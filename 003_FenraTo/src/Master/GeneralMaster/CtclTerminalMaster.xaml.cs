@@ -107,7 +107,7 @@ namespace FenraTo.Master.GeneralMaster
 
         #region Global Declaration
         List<ExchangeMaster> _listExchange = null;
-        List<ProductMaster> _listProduct = null;
+        List<Model.ProductMaster> _listProduct = null;
         List<Model.GetCtclTerminalMaster> _listfinal = null;
         getClientlisttable pledgee = null;
         Model.GetCtclTerminalMaster objdeab = null;
@@ -1335,7 +1335,7 @@ namespace FenraTo.Master.GeneralMaster
                 if (DeCompressor.Execute<List<Model.ListContainer>>(e.Result, out _listCTCL1, false, "", ""))
                 {
                     //Product Bind
-                    _listProduct = DeCompressor.Execute<List<ProductMaster>>(_listCTCL1[2].ListItem, "");
+                    _listProduct = DeCompressor.Execute<List<Model.ProductMaster>>(_listCTCL1[2].ListItem, "");
                     _listExchange = DeCompressor.Execute<List<ExchangeMaster>>(_listCTCL1[1].ListItem, "");
 
                     ccboProductDescription.ItemsSource = _listProduct;

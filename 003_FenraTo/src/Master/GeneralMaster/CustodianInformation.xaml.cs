@@ -245,10 +245,10 @@ namespace FenraTo.Master.GeneralMaster
                                            {
                                                ccboExchange.Focus();
                                            });
-                ccboExchange.SetIsRequired(true);
-                ctxtPartcode.SetIsRequired(true);
-                ctxtCustcode.SetIsRequired(true);
-                ctxtCustdinst.SetIsRequired(true);
+                MyControlManager.SetIsRequired(ccboExchange, true);
+                MyControlManager.SetIsRequired(ctxtPartcode, true);
+                MyControlManager.SetIsRequired(ctxtCustcode, true);
+                MyControlManager.SetIsRequired(ctxtCustdinst, true);
             }
             else
             {
@@ -276,10 +276,10 @@ namespace FenraTo.Master.GeneralMaster
                                            {
                                                ctxtTermicode.Focus();
                                            });
-                ccboExchange.SetIsRequired(true);
-                ctxtPartcode.SetIsRequired(true);
-                ctxtCustcode.SetIsRequired(true);
-                ctxtCustdinst.SetIsRequired(true);
+                MyControlManager.SetIsRequired(ccboExchange, true);
+                MyControlManager.SetIsRequired(ctxtPartcode, true);
+                MyControlManager.SetIsRequired(ctxtCustcode, true);
+                MyControlManager.SetIsRequired(ctxtCustdinst, true);
             }
             else
             {

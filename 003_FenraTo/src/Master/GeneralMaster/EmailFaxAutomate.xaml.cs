@@ -421,15 +421,15 @@ namespace FenraTo.Master.GeneralMaster
                     {
                         if (_PrintOptionsSC.OutputIndex == 0)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintServices.PrintOutput.Preview, null, true);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 1, null, true);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 1)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintServices.PrintOutput.Fax, null, true);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 2, null, true);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 3)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintServices.PrintOutput.eMail, null, true);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 4, null, true);
                         }
                     }
                 }

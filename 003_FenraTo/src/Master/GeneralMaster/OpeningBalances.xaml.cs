@@ -131,7 +131,7 @@ namespace FenraTo.Master.GeneralMaster
             mClient.getOpeningBalancesCompleted += new EventHandler<getOpeningBalancesCompletedEventArgs>(mClient_getOpeningBalancesCompleted);
             // A null product selection throws here, because the "as" cast yields null before
             // NPRODUCTCODE is read.
-            mClient.getOpeningBalancesAsync(ccboBranch.Text, ccboExch.SelectedItem.CODE, Convert.ToString((ccboProductcategory.SelectedItem as GetProductMaster).NPRODUCTCODE));
+            mClient.getOpeningBalancesAsync(ccboBranch.Text, (ccboExch.SelectedItem as getExchangemaster).CODE, Convert.ToString((ccboProductcategory.SelectedItem as GetProductMaster).NPRODUCTCODE));
             IsLoading = true;
             lcFliper.StartTimer();
         }
@@ -250,7 +250,7 @@ namespace FenraTo.Master.GeneralMaster
                         // The pipe characters split the header into three lines: the financial
                         // year, the selection, and the totals. Example: "Debit Total : 1500.00 ,
                         // Credit Total : 1500.00".
-                        sRepHdr = "Opening Balance For the Financial Year " + CurrentCompany.FinancialYear + "|Branch Name :" + ccboBranch.Text + "  Exchange Name :" + ccboExch.SelectedItem.CODE + "  Product Name :" + (ccboProductcategory.SelectedItem as GetProductMaster).CPRODUCTDESCRIPTION + "|Debit Total : " + tcDebit + " ,  Credit Total : " + tcCredit;
+                        sRepHdr = "Opening Balance For the Financial Year " + CurrentCompany.FinancialYear + "|Branch Name :" + ccboBranch.Text + "  Exchange Name :" + (ccboExch.SelectedItem as getExchangemaster).CODE + "  Product Name :" + (ccboProductcategory.SelectedItem as GetProductMaster).CPRODUCTDESCRIPTION + "|Debit Total : " + tcDebit + " ,  Credit Total : " + tcCredit;
                         // Each field name in this list pairs by position with a colour in
                         // lcColorStyle. Here the account name is cyan and the opening balance is
                         // yellow.
@@ -391,15 +391,15 @@ namespace FenraTo.Master.GeneralMaster
                     {
                         if (_PrintOptionsSC.OutputIndex == 0)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, PrintDocument.Preview, null, true);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 1, null, true);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 1)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, PrintDocument.Print, null, true);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 2, null, true);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 3)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, PrintDocument.View, null, true);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 4, null, true);
                         }
                     }
                 }
@@ -822,7 +822,7 @@ namespace FenraTo.Master.GeneralMaster
                     mClient.OpningBalSaveCompleted += new EventHandler<OpningBalSaveCompletedEventArgs>(mExcProc_OpningBalSaveCompleted);
                     // The uploaded file name, the balance flag and the current selectors are sent
                     // together. The selectors must not change between the upload and the save.
-                    mClient.OpningBalSaveAsync(e.ItemInfo.Name, DrCr, ccboBranch.Text, ccboExch.SelectedItem.CODE, ccboExch.SelectedItem.CSEGMENTPERMITTED, CurrentCompany.FinStartdate, Convert.ToInt32((ccboProductcategory.SelectedItem as GetProductMaster).NPRODUCTCODE));
+                    mClient.OpningBalSaveAsync(e.ItemInfo.Name, DrCr, ccboBranch.Text, (ccboExch.SelectedItem as getExchangemaster).CODE, (ccboExch.SelectedItem as getExchangemaster).CSEGMENTPERMITTED, CurrentCompany.FinStartdate, Convert.ToInt32((ccboProductcategory.SelectedItem as GetProductMaster).NPRODUCTCODE));
                 }
             }
             catch (Exception ex)

@@ -187,7 +187,7 @@ namespace FenraTo.Master.GeneralMaster
             {
                 // Serializes the field rather than ItemsSource, so a save right after Cancel (grid
                 // cleared) is rejected by the null check above, never sending stale data.
-                byte[] data = Client.Serialize(_SMSuseddefined);
+                byte[] data = ServerSerialization.Client.Serialize(_SMSuseddefined);
                 byte[] bytBuffer = DeCompressor.GetCompressedByteArray(data);
                 objUploader = new Uploader(string.Empty, bytBuffer);
 

@@ -50,10 +50,13 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI.ConvertDematFiles
         UploadControl UploadVar1 = null;
         Dpc9fileconvert loRow = null;
         SaveFileDialog objSFD = null;
+        // The grid's space-bar tip, a resource of grConDpc9 (SelectRecordTip).
+        System.Windows.Controls.TextBlock txtselectrec = null;
 
         public Dpc9Conversion()
         {
             this.InitializeComponent();
+            txtselectrec = (System.Windows.Controls.TextBlock)grConDpc9.Resources["SelectRecordTip"];
             this._CurrActionControl = this.btnBasic;
             this.ShortCutBind();
             GridColumnGenerator();

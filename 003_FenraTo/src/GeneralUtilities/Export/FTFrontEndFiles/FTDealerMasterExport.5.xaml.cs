@@ -66,9 +66,9 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
             string confirmationString = "Would you Wish To Download the " + lcWord + " file ?";
             ConfirmationWindow ConfWindo = new ConfirmationWindow(confirmationString, "Confirmation Window");
             ConfWindo.Show();
-            ConfWindo.WorkDone += (s, res) =>
+            ConfWindo.WorkDone += (completedWork) =>
              {
-                 if (res.Result == MessageBoxResult.Yes)
+                 if (completedWork)
                  {
                      this.SaveFileDialogToSaveFileStream(lcZipStream, lcFileName);
                  }
@@ -459,9 +459,9 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                 {
                     if (_ReportData.COPTION == "brAsianCERCF1408")
                     {
-                        _ReportData.tnTplus1Basis = cboSelectionCriteria.ComboSelectedItem("T+1 Basis");
-                        _ReportData.tnIgnoreTodayBuy = cboSelectionCriteria.ComboSelectedItem("Ignore Today Buying");
-                        _ReportData.tnClearingHoliday = cboSelectionCriteria.ComboSelectedItem("Clearing Holiday");
+                        _ReportData.tnTplus1Basis = Helper.ComboSelectedItem(cboSelectionCriteria, "T+1 Basis");
+                        _ReportData.tnIgnoreTodayBuy = Helper.ComboSelectedItem(cboSelectionCriteria, "Ignore Today Buying");
+                        _ReportData.tnClearingHoliday = Helper.ComboSelectedItem(cboSelectionCriteria, "Clearing Holiday");
                         _ReportData.tcExportDataFor = ccboExportdatafor.Text;
                         _ReportData.tcCashsettlementfilter = PrepareExchangeOption("Sauda");
                         _ReportData.tnAngleSelection = 1;

@@ -218,7 +218,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
             }
 
             _BookType = null;
-            _Regioncode = _Branchcode = _ZonalMaster = null;
+            _Regioncode = null; _Branchcode = null; _ZonalMaster = null;
 
             // All filter, heading and file-name strings go back to null, and the matching numeric
             // settings on the next line go back to 0. Code that reads them after Dispose must

@@ -511,6 +511,63 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             }
         }
 
+        /// <summary>
+        /// Loads the client's remissier record. No piece of the first commit holds this fetch; it
+        /// reads the reply as the client master's remissier tabs read the same operation: the
+        /// sub-broker rows in the first container, the exchange rows in the second and the
+        /// detail row in the third. The record is shown read-only unless the screen is editing.
+        /// </summary>
+        public void FetchingRecord(int? nRecordNo, string cclientcode)
+        {
+            this.IsLoading = true;
+            loWebSrv = ServiceFactory.CreateMasterClient();
+            loWebSrv.getRemissierDetailsCompleted += new EventHandler<getRemissierDetailsCompletedEventArgs>(loWebSrv_getRemissierDetailsCompleted);
+            loWebSrv.getRemissierDetailsAsync(nRecordNo ?? 0, cclientcode);
+        }
 
+        private void loWebSrv_getRemissierDetailsCompleted(object sender, getRemissierDetailsCompletedEventArgs e)
+        {
+            ((MasterServiceClient)sender).getRemissierDetailsCompleted -= loWebSrv_getRemissierDetailsCompleted;
+            List<ListContainer> container = null;
+            this.IsLoading = false;
+            RemissierDetail1Context = null;
+            RemissierDetailContext = null;
+            RemissierExchDetailContext = null;
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out container))
+            {
+                RemissierDetailContext = DeCompressor.Execute<List<RemissierDetailSC>>(container[0].ListItem);
+                RemissierExchDetailContext = DeCompressor.Execute<List<RemissierExchDetailSC>>(container[1].ListItem);
+                List<RemissierDetail1SC> remiList = DeCompressor.Execute<List<RemissierDetail1SC>>(container[2].ListItem);
+                if (remiList != null && remiList.Count > 0)
+                {
+                    RemissierDetail1Context = remiList[0];
+                    RemissierDetail1Context.IsReadOnly = CurrCRUDState != "Updated";
+                }
+            }
+        }
+
+        /// <summary>
+        /// Raises RemiExchZoom for a double-click on a business cell with visible text, as the
+        /// client master's exchange-wise remissier grid does.
+        /// </summary>
+        private void grvwRemiExch_RowDoubleClick(object sender, RowDoubleClickEventArgs e)
+        {
+            try
+            {
+                if (grdRemiexch.GetFocusedRow() != null)
+                {
+                    string lstrFieldValue = string.Empty;
+                    if (grdRemiexch.CurrentColumn.FieldName == "Ccashsegmentbusiness")
+                        lstrFieldValue = grdRemiexch.GetFocusedRowCellDisplayText("Ccashsegmentbusiness").ToString();
+                    else if (grdRemiexch.CurrentColumn.FieldName == "Futuresbusiness")
+                        lstrFieldValue = grdRemiexch.GetFocusedRowCellDisplayText("Futuresbusiness").ToString();
+                    else if (grdRemiexch.CurrentColumn.FieldName == "Optionbusiness")
+                        lstrFieldValue = grdRemiexch.GetFocusedRowCellDisplayText("Optionbusiness").ToString();
+                    if (!string.IsNullOrWhiteSpace(lstrFieldValue))
+                        RemiExchZoom(this, new EventArgs());
+                }
+            }
+            catch (Exception ex) { FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name); }
+        }
     }
 }

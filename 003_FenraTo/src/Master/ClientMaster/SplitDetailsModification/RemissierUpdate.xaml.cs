@@ -558,5 +558,179 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
 
         }
 
+
+        // Slots 3 and 4 take their names from the second sub-broker list (_GetSubBrok3), as in
+        // the client master's remissier tab; otherwise they follow slot 2.
+        private void ctxtsubcode3_PopupClosed(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
+        {
+            if (e.EditValue != null)
+            {
+                List<Model.ClientDetailSC> _GetSubName;
+                RemissierDetail1Context.Subrok13 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                if (ctxtsubcode3 != null)
+                {
+                    _GetSubName = this._GetSubBrok3.Where(j => j.Clientcode == e.EditValue.ToString()).ToList();
+                    if (_GetSubName.Count > 0)
+                    {
+                        ctxtsubname3.Text = _GetSubName.FirstOrDefault().Clientname;
+                        RemissierDetail1Context.Subrok13 = RemissierDetail1Context.Subrok13;
+                        if (string.IsNullOrWhiteSpace(ctxtsubcode3.Text) && string.IsNullOrWhiteSpace(ctxtsubname3.Text))
+                        {
+                            ctxtjobbingrate3.Text = "00.00";
+                            ctxtdelgrate3.Text = "00.00";
+                            ctxtfutrate3.Text = "00.00";
+                            ctxtoptionrate3.Text = "00.00";
+                            SetGridDataZero("3");
+                            SubBrok3ReadOnly(true);
+                        }
+                        else
+                        {
+                            SubBrok3ReadOnly(false);
+                        }
+                    }
+
+                }
+            }
+        }
+
+        private void ctxtsubcode3_SelectedIndexChanged(object sender, RoutedEventArgs e)
+        {
+
+            DevExpress.Xpf.Grid.LookUp.LookUpEdit ctxtcscname = sender as DevExpress.Xpf.Grid.LookUp.LookUpEdit;
+            if (ctxtcscname.SelectedItem != null)
+            {
+                string _GetSubCode = (ctxtcscname.SelectedItem as Model.ClientDetailSC).Clientcode;
+                List<Model.ClientDetailSC> _GetSubName;
+                RemissierDetail1Context.Subrok13 = _GetSubCode;
+                if (ctxtsubcode3 != null)
+                {
+                    _GetSubName = this._GetSubBrok3.Where(j => j.Clientcode == _GetSubCode).ToList();
+                    if (_GetSubName.Count > 0)
+                    {
+                        ctxtsubname3.Text = _GetSubName.FirstOrDefault().Clientname;
+                        RemissierDetail1Context.Subrok13 = RemissierDetail1Context.Subrok13;
+                        if (string.IsNullOrWhiteSpace(ctxtsubcode3.Text) && string.IsNullOrWhiteSpace(ctxtsubname3.Text))
+                        {
+                            ctxtjobbingrate3.Text = "00.00";
+                            ctxtdelgrate3.Text = "00.00";
+                            ctxtfutrate3.Text = "00.00";
+                            ctxtoptionrate3.Text = "00.00";
+                            SubBrok3ReadOnly(true);
+                        }
+                        else
+                        {
+                            SubBrok3ReadOnly(false);
+                        }
+                    }
+                }
+                if (CurrCRUDState == "Updated")
+                    ChangeGridData("ctxtsubcode3");
+            }
+        }
+
+        private void ctxtsubcode4_PopupClosed(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
+        {
+            if (e.EditValue != null)
+            {
+                List<Model.ClientDetailSC> _GetSubName;
+                RemissierDetail1Context.Subrok14 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                if (ctxtsubcode4 != null)
+                {
+                    _GetSubName = this._GetSubBrok3.Where(j => j.Clientcode == e.EditValue.ToString()).ToList();
+                    if (_GetSubName.Count > 0)
+                    {
+                        ctxtsubname4.Text = _GetSubName.FirstOrDefault().Clientname;
+                        RemissierDetail1Context.Subrok14 = RemissierDetail1Context.Subrok14;
+                        if (string.IsNullOrWhiteSpace(ctxtsubcode4.Text) && string.IsNullOrWhiteSpace(ctxtsubname4.Text))
+                        {
+                            ctxtjobbingrate4.Text = "00.00";
+                            ctxtdelgrate4.Text = "00.00";
+                            ctxtfutrate4.Text = "00.00";
+                            ctxtoptionrate4.Text = "00.00";
+                            SetGridDataZero("4");
+                            SubBrok4ReadOnly(true);
+                        }
+                        else
+                        {
+                            SubBrok4ReadOnly(false);
+                        }
+                    }
+
+                }
+            }
+        }
+
+        private void ctxtsubcode4_SelectedIndexChanged(object sender, RoutedEventArgs e)
+        {
+
+            DevExpress.Xpf.Grid.LookUp.LookUpEdit ctxtcscname = sender as DevExpress.Xpf.Grid.LookUp.LookUpEdit;
+            if (ctxtcscname.SelectedItem != null)
+            {
+                string _GetSubCode = (ctxtcscname.SelectedItem as Model.ClientDetailSC).Clientcode;
+                List<Model.ClientDetailSC> _GetSubName;
+                RemissierDetail1Context.Subrok14 = _GetSubCode;
+                if (ctxtsubcode4 != null)
+                {
+                    _GetSubName = this._GetSubBrok3.Where(j => j.Clientcode == _GetSubCode).ToList();
+                    if (_GetSubName.Count > 0)
+                    {
+                        ctxtsubname4.Text = _GetSubName.FirstOrDefault().Clientname;
+                        RemissierDetail1Context.Subrok14 = RemissierDetail1Context.Subrok14;
+                        if (string.IsNullOrWhiteSpace(ctxtsubcode4.Text) && string.IsNullOrWhiteSpace(ctxtsubname4.Text))
+                        {
+                            ctxtjobbingrate4.Text = "00.00";
+                            ctxtdelgrate4.Text = "00.00";
+                            ctxtfutrate4.Text = "00.00";
+                            ctxtoptionrate4.Text = "00.00";
+                            SubBrok4ReadOnly(true);
+                        }
+                        else
+                        {
+                            SubBrok4ReadOnly(false);
+                        }
+                    }
+                }
+                if (CurrCRUDState == "Updated")
+                    ChangeGridData("ctxtsubcode4");
+            }
+        }
+
+        private void ctxtsubcode4_EditValueChanged(object sender, DevExpress.Xpf.Editors.EditValueChangedEventArgs e)
+        {
+            List<Model.ClientDetailSC> _GetSubName;
+            if (ClientMasterInst.UserAction.CrudState != null)
+            {
+                if (ClientMasterInst.UserAction.CrudState.ToString() == "Inserted" | ClientMasterInst.UserAction.CrudState.ToString() == "Updated")
+                {
+                    if (!string.IsNullOrWhiteSpace(ctxtsubcode4.Text))
+                    {
+                        RemissierDetail1Context.Subrok14 = (!string.IsNullOrWhiteSpace(ctxtsubcode4.Text)) ? ctxtsubcode4.Text : string.Empty;
+                        if (ctxtsubcode4 != null)
+                        {
+                            _GetSubName = this._GetSubBrok3.Where(j => j.Clientcode == ctxtsubcode4.Text.ToString()).ToList();
+                            if (_GetSubName.Count > 0)
+                            {
+                                ctxtsubname4.Text = _GetSubName.FirstOrDefault().Clientname;
+                                RemissierDetail1Context.Subrok14 = RemissierDetail1Context.Subrok14;
+                                if (string.IsNullOrWhiteSpace(ctxtsubcode4.Text) && string.IsNullOrWhiteSpace(ctxtsubname4.Text))
+                                {
+                                    ctxtjobbingrate4.Text = "00.00";
+                                    ctxtdelgrate4.Text = "00.00";
+                                    ctxtfutrate4.Text = "00.00";
+                                    ctxtoptionrate4.Text = "00.00";
+                                    SubBrok4ReadOnly(true);
+                                }
+                                else
+                                {
+                                    SubBrok4ReadOnly(false);
+                                }
+                            }
+                        }
+                    }
+                }
+            }
+            if (CurrCRUDState == "Updated")
+                ChangeGridData("ctxtsubcode4");
+        }
     }
 }

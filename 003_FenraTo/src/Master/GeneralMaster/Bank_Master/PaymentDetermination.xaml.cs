@@ -416,7 +416,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
         }
         private void wndPrintOption_Loaded(object sender, RoutedEventArgs e)
         {
-            if (cboSlctOtput.cboSelectOutput.ItemsSource.Count > 0)
+            if (((System.Collections.ICollection)cboSlctOtput.cboSelectOutput.ItemsSource).Count > 0)
             {
                 _MainList = new List<tblld>();
                 _MainList = (List<tblld>)cboSlctOtput.cboSelectOutput.ItemsSource;

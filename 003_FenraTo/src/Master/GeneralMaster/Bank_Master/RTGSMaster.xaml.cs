@@ -907,7 +907,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
                 {
                     // Only the first container is read, and the record bound to the form is its
                     // first row.
-                    List<getRTGSBankMaster> vGetRTGSBankMaster = DeCompressor.Execute<getRTGSBankMaster>(list[0].ListItem, "");
+                    List<getRTGSBankMaster> vGetRTGSBankMaster = DeCompressor.Execute<List<getRTGSBankMaster>>(list[0].ListItem, "");
                     LayoutRoot.DataContext = vGetRTGSBankMaster[0];
                     Dispatcher.BeginInvoke(() =>
                     {
@@ -939,7 +939,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             if (DeCompressor.ErrorHandle(e.Error, "", null, "")
                 && DeCompressor.Execute(e.Result, out list, true))
             {
-                List<getRTGSBankMaster> vGetRTGSBankMaster = DeCompressor.Execute<getRTGSBankMaster>(list[0].ListItem, "");
+                List<getRTGSBankMaster> vGetRTGSBankMaster = DeCompressor.Execute<List<getRTGSBankMaster>>(list[0].ListItem, "");
                 // An empty list means the table has no records. After a delete, the fields are
                 // also cleared so the removed values are not left on screen.
                 if (vGetRTGSBankMaster.Count == 0)

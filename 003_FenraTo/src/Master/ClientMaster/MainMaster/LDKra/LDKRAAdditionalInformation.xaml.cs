@@ -61,7 +61,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.LDKra
                 // block.
                 client.getAdditionalInformCompleted += (src, e) =>
                 {
-                    AppControls.notifyOld objNotify = null;
+                    System.Windows.Controls.Control objNotify = null;
                     if (DeCompressor.ErrorHandle(e.Error, "", objNotify))
                     {
                         if (DeCompressor.Execute(e.Result, out System.Collections.Generic.List<Model.AdditionalinformSC> lc_grid, false, "", ""))
@@ -130,7 +130,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.LDKra
             MasterServiceClient client = ServiceFactory.CreateMasterClient();
             client.getAddnlGridLookupCompleted += (src, e) =>
             {
-                AppControls.notifyOld objNotify = null;
+                System.Windows.Controls.Control objNotify = null;
                 if (DeCompressor.ErrorHandle(e.Error, "", objNotify))
                 {
                     if (DeCompressor.Execute<System.Collections.Generic.List<Model.ListContainer>>(e.Result, out System.Collections.Generic.List<Model.ListContainer> lc_grid, false, "", ""))
