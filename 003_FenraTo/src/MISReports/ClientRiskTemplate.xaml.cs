@@ -208,18 +208,18 @@ namespace FenraTo.MISReports
                         // through the grid's edit and commit cycle.
                         gcProductRiskID.View.ShowEditor();
                         if (lcList.EditValue == null)
-                            return false;
+                            return;
 
                         str = lcList.SelectedItem.ToString();
                         GetMarginType marginlist = (GetMarginType)lcList.SelectedItem;
                         gcProductRiskID.SetCellValue(gcProductRiskID.View.FocusedRowHandle, gcProductRiskID.Columns["MarginType"], marginlist.MarginType);
                         gcProductRiskID.View.CommitEditing();
-                        return true;
+                        return;
                     }
                     catch (Exception ex)
                     {
                         FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
-                        return false;
+                        return;
                     }
                 };
                 // The list appears as a modal floating dialog anchored on the active cell editor.

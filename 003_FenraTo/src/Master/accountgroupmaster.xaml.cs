@@ -267,7 +267,7 @@ namespace FenraTo.Master
                     if (e.UserState.ToString() == "Excel")
                     {
                         if (e.UserState.ToString() != "Browse")
-                            searchbox.GridControl.ItemsSource = DeCompressor.Execute(lstvalue[0].ListItem, "");
+                            searchbox.GridControl.ItemsSource = DeCompressor.Execute<List<getAccountGroup>>(lstvalue[0].ListItem, "");
 
                         if (e.UserState.ToString() == "Excel" || e.UserState.ToString() == "Excel")
                         {
@@ -455,7 +455,7 @@ namespace FenraTo.Master
                 // row there is nothing to check against, so the method returns.
                 if (searchbox.GridControl.CurrentItem == null) return;
                 string _loActGroupName = ((getAccountGroup)searchbox.GridControl.CurrentItem).ActGroupName;
-                loAccGroupLst = DeCompressor.Execute(lstvalue[0].ListItem, "");
+                loAccGroupLst = DeCompressor.Execute<List<getAccountGroup>>(lstvalue[0].ListItem, "");
 
                 var loGrpLst = loAccGroupLst.Where(i => i.MainLevelGroupType == _loActGroupName);
                 List<getAccountGroup> _lotempList = new List<getAccountGroup>();
@@ -629,7 +629,7 @@ namespace FenraTo.Master
                 // A blank first entry lets the user choose "no type" for a level. SelectedIndex 0
                 // picks that blank entry by default.
                 lstfilliter.Add(new getAccountGroup { MainLevelGroupType = " " });
-                lstfilliter.AddRange(DeCompressor.Execute(lstvalue[0].ListItem, ""));
+                lstfilliter.AddRange(DeCompressor.Execute<List<getAccountGroup>>(lstvalue[0].ListItem, ""));
                 cbcActGrpType.ItemsSource = lstfilliter;
                 cbcActGrpType.DisplayMember = "MainLevelGroupType";
                 cbcActGrpType.ValueMember = "MainLevelGroupType";
@@ -641,7 +641,7 @@ namespace FenraTo.Master
                 lstfilliter2.Add(new getAccountGroup { SecondLevelGroupType = " " });
                 // The reply must hold two list containers: index 0 for main-level types and index
                 // 1 for second-level types.
-                lstfilliter2.AddRange(DeCompressor.Execute(lstvalue[1].ListItem, ""));
+                lstfilliter2.AddRange(DeCompressor.Execute<List<getAccountGroup>>(lstvalue[1].ListItem, ""));
                 cbc2ndLevel.ItemsSource = lstfilliter2;
                 cbc2ndLevel.DisplayMember = "SecondLevelGroupType";
                 cbc2ndLevel.ValueMember = "SecondLevelGroupType";

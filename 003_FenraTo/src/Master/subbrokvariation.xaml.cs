@@ -1202,7 +1202,7 @@ namespace FenraTo.Master
         {
             List<ListContainer> lst;
             IsLoading = false;
-            if (DeCompressor.ErrorHandle(e.Error, func: "") &&
+            if (DeCompressor.ErrorHandle(e.Error, "") &&
                 DeCompressor.Execute(e.Result, out lst))
             {
                 List<RemissierDetail1SC> _Branches = DeCompressor.Execute<List<RemissierDetail1SC>>(lst[2].ListItem);
@@ -1225,7 +1225,7 @@ namespace FenraTo.Master
             List<ListContainer> lst;
             IsLoading = false;
             List<ClientDetailSC> _Branches = new List<ClientDetailSC>();
-            if (DeCompressor.ErrorHandle(e.Error, func: "") &&
+            if (DeCompressor.ErrorHandle(e.Error, "") &&
                 DeCompressor.Execute(e.Result, out lst))
             {
                 List<ClientDetailSC> _SubBrok;
@@ -1304,7 +1304,7 @@ namespace FenraTo.Master
             _MasterProxy.GetSubBrokVariationCompleted -= new EventHandler<GetSubBrokVariationCompletedEventArgs>(_MasterProxy_GetSubBrokVariationCompleted);
             // Only a successful save clears the form. A failed save leaves the entries in place
             // for another try.
-            if (DeCompressor.ErrorHandle(e.Error, func: ""))
+            if (DeCompressor.ErrorHandle(e.Error, ""))
             {
                 MessageHelper.Show("Record Saved Successfully", "Confirmation", txtBranchCode);
                 TextClear();
@@ -1318,7 +1318,7 @@ namespace FenraTo.Master
 
             _MemDet = new List<getSearchData>();
 
-            if (DeCompressor.ErrorHandle(e.Error, func: "") &&
+            if (DeCompressor.ErrorHandle(e.Error, "") &&
                 DeCompressor.Execute(e.Result, e.Error, out _MemDet))
             {
                 // Keeps only rows whose code equals the typed start client exactly.
@@ -1350,7 +1350,7 @@ namespace FenraTo.Master
                 gcSearchClientFrom.GridControl.ShowLoadingPanel = false;
 
                 List<getSearchData> _Brokerage = new List<getSearchData>();
-                if (DeCompressor.ErrorHandle(e.Error, func: "") &&
+                if (DeCompressor.ErrorHandle(e.Error, "") &&
                     DeCompressor.Execute(e.Result, e.Error, out _Brokerage))
                 {
                     if (_Brokerage.Count == 0)
@@ -1377,7 +1377,7 @@ namespace FenraTo.Master
                 _MasterProxy.getSubBrokMasterDetailCompleted -= new EventHandler<getSubBrokMasterDetailCompletedEventArgs>(_MasterProxy_getSubBrokMasterDetailCompleted);
                 List<ListContainer> Lstcontainer = null;
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error, func: "") &&
+                if (DeCompressor.ErrorHandle(e.Error, "") &&
                 DeCompressor.Execute(e.Result, out Lstcontainer))
                 {
                     List<SubBrokExchSC> Lstdata = DeCompressor.Execute<List<SubBrokExchSC>>(Lstcontainer[0].ListItem);
@@ -1406,7 +1406,7 @@ namespace FenraTo.Master
                 _MasterProxy.getSubBrokFillMasterCompleted -= new EventHandler<getSubBrokFillMasterCompletedEventArgs>(_MasterProxy_getSubBrokFillMasterCompleted1);
                 List<ListContainer> Lstcontainer = null;
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error, func: "") &&
+                if (DeCompressor.ErrorHandle(e.Error, "") &&
                 DeCompressor.Execute(e.Result, out Lstcontainer))
                 {
                     // The end-client rows are read from list 3, as for the start client. An empty
@@ -1440,7 +1440,7 @@ namespace FenraTo.Master
                 _MasterProxy.getSubBrokFillMasterCompleted -= new EventHandler<getSubBrokFillMasterCompletedEventArgs>(_MasterProxy_getSubBrokFillMasterCompleted2);
                 List<ListContainer> Lstcontainer = null;
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error, func: "") &&
+                if (DeCompressor.ErrorHandle(e.Error, "") &&
                 DeCompressor.Execute(e.Result, out Lstcontainer))
                 {
                     // Family rows are in list 2 for both the start and end family lookups.
@@ -1472,7 +1472,7 @@ namespace FenraTo.Master
                 _MasterProxy.getSubBrokFillMasterCompleted -= new EventHandler<getSubBrokFillMasterCompletedEventArgs>(_MasterProxy_getSubBrokFillMasterCompleted3);
                 List<ListContainer> Lstcontainer = null;
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error, func: "") &&
+                if (DeCompressor.ErrorHandle(e.Error, "") &&
                 DeCompressor.Execute(e.Result, out Lstcontainer))
                 {
                     List<SubBrokFamilyMasterSC> _Family = DeCompressor.Execute<List<SubBrokFamilyMasterSC>>(Lstcontainer[2].ListItem);
@@ -1503,7 +1503,7 @@ namespace FenraTo.Master
                 _MasterProxy.getSubBrokFillMasterCompleted -= new EventHandler<getSubBrokFillMasterCompletedEventArgs>(_MasterProxy_getSubBrokFillMasterCompleted);
                 List<ListContainer> Lstcontainer = null;
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error, func: "") &&
+                if (DeCompressor.ErrorHandle(e.Error, "") &&
                 DeCompressor.Execute(e.Result, out Lstcontainer))
                 {
                     List<getClientlisttable> _Client = DeCompressor.Execute<List<getClientlisttable>>(Lstcontainer[3].ListItem);
@@ -1538,7 +1538,7 @@ namespace FenraTo.Master
                 // The loading panel is cleared before the error check, so it goes away on failure
                 // too.
                 gcSearchClientList.GridControl.ShowLoadingPanel = false;
-                if (DeCompressor.ErrorHandle(e.Error, func: "") && DeCompressor.Execute(e.Result, out Lstcontainer))
+                if (DeCompressor.ErrorHandle(e.Error, "") && DeCompressor.Execute(e.Result, out Lstcontainer))
                 {
                     if (lcSearchType == "ClientList")
                     {
@@ -1583,7 +1583,7 @@ namespace FenraTo.Master
                 _MasterProxy.getSubBrokFillMasterCompleted -= new EventHandler<getSubBrokFillMasterCompletedEventArgs>(_MasterProxy_getSubBrokFillMasterCompleted4);
                 List<ListContainer> Lstcontainer = null;
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error, func: "") &&
+                if (DeCompressor.ErrorHandle(e.Error, "") &&
                 DeCompressor.Execute(e.Result, out Lstcontainer))
                 {
                     // Remembers the branch the sub-broker list was loaded for, along with list 0

@@ -389,7 +389,7 @@ namespace FenraTo.Master.General_Master
                     IsLoading = true;
                     objMainReport = ServiceFactory.CreateMainReportsClient();
                     objMainReport.getSYDALIASuperSaverCompleted += objMainReport_getSYDALIASuperSaverCompleted;
-                    objMainReport.getSYDALIASuperSaverAsync(lnSLN, ldtTranDate);
+                    objMainReport.getSYDALIASuperSaverAsync(lnSLN, ldtTranDate, ldtTranDate);
                 }
                 else
                     MessageHelper.Show("Option Pending", "Option");
@@ -425,7 +425,7 @@ namespace FenraTo.Master.General_Master
                     IsLoading = true;
                     mDuplex = ServiceFactory.CreateReportProgressServiceClient();
                     mDuplex.getSuperSaverLetterCompleted += mDuplex_getSuperSaverLetterCompleted;
-                    mDuplex.getSuperSaverLetterAsync(pParamText, lcPrintOptSelected + "|" + Convert.ToString(lnSLN));
+                    mDuplex.getSuperSaverLetterAsync(pParamText, lcPrintOptSelected + "|" + Convert.ToString(lnSLN), string.Empty);
                     ServiceFactory.PdfGeneratedCountReceived += new ServiceFactory.PdfGeneratedCountRecd(mDuplex_PdfGeneratedCountReceived);
                     DuplexExpStatus.PDFCompleted += (s1, e1) =>
                     {

@@ -551,7 +551,24 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
             return true;
         }
 
-
-
+        /// <summary>
+        /// Saves the export's zip to the file the user picks, as the class's other download paths
+        /// do with objSFD. No piece of the first commit holds this member.
+        /// </summary>
+        private void SaveFileDialogToSaveFileStream(byte[] lcZipStream, string lcFileName)
+        {
+            objSFD = new SaveFileDialog();
+            objSFD.DefaultExt = "*.zip";
+            objSFD.Filter = "All files (*.Zip)|*.Zip";
+            objSFD.DefaultFileName = lcFileName;
+            objSFD.FilterIndex = 1;
+            if (objSFD.ShowDialog() == true)
+            {
+                BinaryWriter writer = new BinaryWriter(objSFD.OpenFile());
+                writer.Write(lcZipStream);
+                writer.Close();
+                MessageHelper.Show("File Saved Successfully", "File Saved", MsgBoxBtnType.Ok);
+            }
+        }
     }
 }
