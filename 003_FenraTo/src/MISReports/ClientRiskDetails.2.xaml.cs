@@ -39,7 +39,7 @@ namespace FenraTo.MISReports
         AddonServiceClient mOptionHistory = null;
 
         SearchBox generateCol = null;
-        readonly LDSearchWindow frmSearch = new LDSearchWindow();
+        LDSearchWindow frmSearch = new LDSearchWindow();
         string CurrCRUDState = string.Empty;
 
         List<GetSubfamily> _listSubFamily = new List<GetSubfamily>();

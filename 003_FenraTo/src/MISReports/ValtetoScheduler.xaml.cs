@@ -269,7 +269,7 @@ namespace FenraTo.MISReports
             }
 
             _proxyUtility = ServiceFactory.CreateUtilityServiceClient();
-            _proxyUtility.getExchangeDetailsCompleted += new EventHandler<getExchangeDetailsCompletedEventArgs>(webSrv_getExchangeDetailsCompleted);
+            _proxyUtility.getExchangeDetailsCompleted += new EventHandler<FenraTo.UtilityServiceProxy.getExchangeDetailsCompletedEventArgs>(webSrv_getExchangeDetailsCompleted);
             _proxyUtility.getExchangeDetailsAsync(" ");
             callOnlineOfflineData();
         }
@@ -1108,7 +1108,7 @@ namespace FenraTo.MISReports
         }
         void webSrv_getExchangeDetailsCompleted(object sender, FenraTo.UtilityServiceProxy.getExchangeDetailsCompletedEventArgs e)
         {
-            _proxyUtility.getExchangeDetailsCompleted -= new EventHandler<getExchangeDetailsCompletedEventArgs>(webSrv_getExchangeDetailsCompleted);
+            _proxyUtility.getExchangeDetailsCompleted -= new EventHandler<FenraTo.UtilityServiceProxy.getExchangeDetailsCompletedEventArgs>(webSrv_getExchangeDetailsCompleted);
             List<ListContainer> lCont;
             if (DeCompressor.ErrorHandle(e.Error))
             {
@@ -1896,7 +1896,7 @@ namespace FenraTo.MISReports
             }
             if (_proxyUtility != null)
             {
-                _proxyUtility.getExchangeDetailsCompleted -= new EventHandler<getExchangeDetailsCompletedEventArgs>(webSrv_getExchangeDetailsCompleted);
+                _proxyUtility.getExchangeDetailsCompleted -= new EventHandler<FenraTo.UtilityServiceProxy.getExchangeDetailsCompletedEventArgs>(webSrv_getExchangeDetailsCompleted);
                 _proxyUtility.Abort();
                 _proxyUtility = null;
             }
