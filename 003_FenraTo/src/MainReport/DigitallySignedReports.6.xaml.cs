@@ -93,7 +93,7 @@ namespace FenraTo.MainReport
         void _InitialloReportProgressServiceClient_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
         {
             StartLoadingPanel("Loading");
-            FenraTo.ReportProgressDuplexProxy.ReportStatusByre rsb = e.ReportStatusn;
+            Model.ReportStatusByre rsb = e.ReportStatusn;
             var Clientsstat = (List<ReportStatus>)Server.Deserialize(rsb.ClientDetails);
             foreach (var item in Clientsstat)
             {
@@ -115,7 +115,7 @@ namespace FenraTo.MainReport
                     dwnldEng.DownloadFileCompleted += new DownloadEngine.DownloadCompleted(dwnldEng_DownloadFileCompleted);
                     var File_Name = e.Result.ZipName;
                     SaveFileDialog tlFileDialog = new SaveFileDialog() { FileName = File_Name };
-                    bool? tlDialogResult = tlFileDialog.ShowDialog() == DialogResult.OK;
+                    bool? tlDialogResult = tlFileDialog.ShowDialog();
                     if (tlDialogResult == true)
                     {
                         dwnldEng.fileStream = tlFileDialog.OpenFile();
@@ -146,6 +146,7 @@ namespace FenraTo.MainReport
 
         //Form10DB
         #region Form10DB
+        private List<EmailLogGrid> ped;
         private List<EmailLogGrid> mlistForm10DB { get { return ped; } set { ped = value; } }
 
         private void Form10DB(object _formdbmultidata)
@@ -253,7 +254,7 @@ namespace FenraTo.MainReport
 
         void _ReportProgressduplexformdb_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
         {
-            FenraTo.ReportProgressDuplexProxy.ReportStatusByre rsb = e.ReportStatusn;
+            Model.ReportStatusByre rsb = e.ReportStatusn;
             var Clientsstat = (List<ReportStatus>)Server.Deserialize(rsb.ClientDetails);
             foreach (var item in Clientsstat)
             {

@@ -27,6 +27,8 @@ using DevExpress.Xpf.Grid.LookUp;
 using FenraTo.CustomControl;
 using FenraTo.MainReportProxy;
 using FenraTo.ReportProgressDuplexProxy;
+using tblld = Model.tblld;
+using ButtonType = AppControls.ButtonType;
 
 namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
 {
