@@ -27,6 +27,7 @@ using System.Windows.Input;
 using DevExpress.Data;
 using System.Reflection;
 using ButtonType = AppControls.ButtonType;
+using FenraTo.Web.Reports.Master.CompanyMaster;
 #endregion
 
 namespace FenraTo.Master.CompanyMaster
@@ -1082,7 +1083,7 @@ namespace FenraTo.Master.CompanyMaster
                 List<GetExchanges> lstLoc1 = DeCompressor.Execute<List<GetExchanges>>(listAdd[0].ListItem, "");
 
                 this.gcDerivativeCompany.ItemsSource = lstLoc1.OrderBy(p => p.EXCHANGES).ToList();
-                grVwCashCompany.View.CommitEditing();
+                gcDerivativeCompany.View.CommitEditing();
                 mobject = ServiceFactory.CreateMyReportsClient();
                 mobject.GetDerivativeMarketLoadCompleted += new EventHandler<GetDerivativeMarketLoadCompletedEventArgs>(mClient_GetDerivativeMarketLoadCompleted1);
                 mobject.GetDerivativeMarketLoadAsync(myPager._CurrRec, false, Convert.ToString(CurrCRUDState),"");

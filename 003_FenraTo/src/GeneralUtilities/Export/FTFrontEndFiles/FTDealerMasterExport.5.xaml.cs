@@ -66,9 +66,9 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
             string confirmationString = "Would you Wish To Download the " + lcWord + " file ?";
             ConfirmationWindow ConfWindo = new ConfirmationWindow(confirmationString, "Confirmation Window");
             ConfWindo.Show();
-            ConfWindo.WorkDone += (s, res) =>
+            ConfWindo.WorkDone += (completedWork) =>
              {
-                 if (res.Result == MessageBoxResult.Yes)
+                 if (completedWork)
                  {
                      this.SaveFileDialogToSaveFileStream(lcZipStream, lcFileName);
                  }
@@ -459,9 +459,9 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                 {
                     if (_ReportData.COPTION == "brAsianCERCF1408")
                     {
-                        _ReportData.tnTplus1Basis = cboSelectionCriteria.ComboSelectedItem("T+1 Basis");
-                        _ReportData.tnIgnoreTodayBuy = cboSelectionCriteria.ComboSelectedItem("Ignore Today Buying");
-                        _ReportData.tnClearingHoliday = cboSelectionCriteria.ComboSelectedItem("Clearing Holiday");
+                        _ReportData.tnTplus1Basis = Helper.ComboSelectedItem(cboSelectionCriteria, "T+1 Basis");
+                        _ReportData.tnIgnoreTodayBuy = Helper.ComboSelectedItem(cboSelectionCriteria, "Ignore Today Buying");
+                        _ReportData.tnClearingHoliday = Helper.ComboSelectedItem(cboSelectionCriteria, "Clearing Holiday");
                         _ReportData.tcExportDataFor = ccboExportdatafor.Text;
                         _ReportData.tcCashsettlementfilter = PrepareExchangeOption("Sauda");
                         _ReportData.tnAngleSelection = 1;
@@ -551,7 +551,24 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
             return true;
         }
 
-
-
+        /// <summary>
+        /// Saves the export's zip to the file the user picks, as the class's other download paths
+        /// do with objSFD. No piece of the first commit holds this member.
+        /// </summary>
+        private void SaveFileDialogToSaveFileStream(byte[] lcZipStream, string lcFileName)
+        {
+            objSFD = new SaveFileDialog();
+            objSFD.DefaultExt = "*.zip";
+            objSFD.Filter = "All files (*.Zip)|*.Zip";
+            objSFD.DefaultFileName = lcFileName;
+            objSFD.FilterIndex = 1;
+            if (objSFD.ShowDialog() == true)
+            {
+                BinaryWriter writer = new BinaryWriter(objSFD.OpenFile());
+                writer.Write(lcZipStream);
+                writer.Close();
+                MessageHelper.Show("File Saved Successfully", "File Saved", MsgBoxBtnType.Ok);
+            }
+        }
     }
 }
