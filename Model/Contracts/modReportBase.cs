@@ -17,6 +17,6 @@ namespace Model
         public bool NSelect { get; set; }
 
         [DataMember]
-        public string nAngleselection { get; set; }
+        public int nAngleselection { get; set; }
     }
 }

@@ -129,7 +129,7 @@ namespace DevExpress.Xpf.Grid
     public partial class ShowingEditorEventArgs : DevExpress.Xpf.Grid.CellValueEventArgs
     {
         public bool Cancel { get; set; }
-        public DevExpress.Xpf.Editors.BaseEdit Editor { get; set; }
+        public object Editor { get; set; }
     }
 
     public partial class FormatCondition : System.Windows.FrameworkContentElement
