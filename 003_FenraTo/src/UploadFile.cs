@@ -216,6 +216,31 @@ namespace FenraTo
         }
 
         [Flags]
+        /// <summary>
+        /// Names some screens give PrintData's option numbers (written from their callers: the output
+        /// device index 0, 1 and 3 maps to 1 print, 2 save to file, 4 preview as text, as
+        /// "OutputIndex + 1" does elsewhere).
+        /// </summary>
+        public enum ePrintMode
+        {
+            PrintDirect = 1,
+            DosFile = 2,
+            DosPreview = 4
+        }
+
+        /// <summary>The same option numbers under the names other screens pass without a cast.</summary>
+        public enum PrintType
+        {
+            PrintDialog = 1,
+            FileSave = 2,
+            DotMatrix = 4
+        }
+
+        public static void PrintData(string fileName, byte[] ZipStream, PrintType OptionSelect, System.Windows.Controls.Control control = null, bool ShowPrtMsg = true)
+        {
+            PrintData(fileName, ZipStream, (int)OptionSelect, control, ShowPrtMsg);
+        }
+
         public enum PrinterStatus
         {
             Busy = 0x00000200, // device is busy
