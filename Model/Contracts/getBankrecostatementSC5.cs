@@ -29,6 +29,6 @@ namespace Model
         public string DVALUEDATE { get; set; }
 
         [DataMember]
-        public string NENTRYNUMBER { get; set; }
+        public long NENTRYNUMBER { get; set; }
     }
 }
