@@ -350,12 +350,6 @@ namespace FenraTo.MasterProxy {
             });
         }
         
-        public void getUserDefineDetailIIAsync(string tcClientCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
-            });
-        }
-        
         public void getUserDefineAsync(string tcClientCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 
@@ -387,12 +381,6 @@ namespace FenraTo.MasterProxy {
         }
         
         public void getUccMastDetailsAsync(string tcClientCode, object userState = null) {
-            System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
-            });
-        }
-        
-        public void getGenOptIAsync(string tcClientCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 
             });

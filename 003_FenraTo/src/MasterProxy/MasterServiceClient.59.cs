@@ -601,8 +601,9 @@ namespace FenraTo.MasterProxy {
         /// <summary>
         /// Starts the second user-defined detail lookup for one client code.
         /// </summary>
-        public void getUserDefineDetailIIAsync(string tcClientCode)
+        public void getUserDefineDetailIIAsync(string tcClientCode, object userState = null)
         {
+            // userState stands in the signature the screens call; the completed event carries the client code.
             if ((this.onBegingetUserDefineDetailII == null))
             {
                 this.onBegingetUserDefineDetailII = new BeginOperationDelegate(this.OngetUserDefineDetailII);
@@ -942,7 +943,8 @@ namespace FenraTo.MasterProxy {
             );
 		}
         
-        public void getGenOptIAsync(string tcClientCode) {
+        public void getGenOptIAsync(string tcClientCode, object userState = null) {
+            // userState stands in the signature the screens call; the completed event carries the client code.
             if ((this.onBegingetGenOptI == null)) {
                 this.onBegingetGenOptI = new BeginOperationDelegate(this.OngetGenOptI);
             }
