@@ -15,6 +15,12 @@ namespace FenraTo.DuplexProxy {
         
         private System.Threading.SendOrPostCallback onMarginexcircallPDFCompletedDelegate;
         
+        private System.ServiceModel.ClientBase<DuplexService>.BeginOperationDelegate onBeginCreateMarginBillDelegate;
+        
+        private System.ServiceModel.ClientBase<DuplexService>.EndOperationDelegate onEndCreateMarginBillDelegate;
+        
+        private System.Threading.SendOrPostCallback onCreateMarginBillCompletedDelegate;
+        
         private System.ServiceModel.ClientBase<DuplexService>.BeginOperationDelegate onBeginSendMarginStatusMailDelegate;
         
         private System.ServiceModel.ClientBase<DuplexService>.EndOperationDelegate onEndSendMarginStatusMailDelegate;
@@ -68,6 +74,8 @@ namespace FenraTo.DuplexProxy {
         public event System.EventHandler<MarginclientdigitallistCompletedEventArgs> MarginclientdigitallistCompleted;
 
         public event System.EventHandler<MarginexcircallPDFCompletedEventArgs> MarginexcircallPDFCompleted;
+        
+        public event System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs> CreateMarginBillCompleted;
 
         public event System.EventHandler<SendMarginStatusMailCompletedEventArgs> SendMarginStatusMailCompleted;
 
@@ -157,6 +165,123 @@ namespace FenraTo.DuplexProxy {
                         tnSegment}, this.onEndMarginclientdigitallistDelegate, this.onMarginclientdigitallistCompletedDelegate, userState);
         }
         
+        public void CreateMarginBill(System.DateTime tdTodaydate, System.DateTime tdEnddate, System.DateTime tdVardate, System.DateTime tdBentopooldate, int tnAngleselection, string ReportName, string tcClientfilter, string tcMainstring, string tcSubstring, string tcClispecfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, int tnMasterstock, string tcClientNameFilter, int tnExcludeEConfirmation, string FileMiddleName, int p22, string tcOutputFormat, string RptLocation, string p25, string p26, int p27, int tnIncludelasclientstock, int tnCliforshortstockdays, int Create, int tntnBenToPoolActual, System.DateTime tdBentopoolenddate, string p33, string p34) {
+            base.Channel.CreateMarginBill(tdTodaydate, tdEnddate, tdVardate, tdBentopooldate, tnAngleselection, ReportName, tcClientfilter, tcMainstring, tcSubstring, tcClispecfilter, tnIncludePoastocks, tnScripvarmargin, tnPersonalstocks, tdT1receiptsdate, tnClearbalance, tnEntireexchange, tcExchangetype, tdMarketdate, tnMasterstock, tcClientNameFilter, tnExcludeEConfirmation, FileMiddleName, p22, tcOutputFormat, RptLocation, p25, p26, p27, tnIncludelasclientstock, tnCliforshortstockdays, Create, tntnBenToPoolActual, tdBentopoolenddate, p33, p34);
+        }
+
+        [System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced)]
+        public System.IAsyncResult BeginCreateMarginBill(System.DateTime tdTodaydate, System.DateTime tdEnddate, System.DateTime tdVardate, System.DateTime tdBentopooldate, int tnAngleselection, string ReportName, string tcClientfilter, string tcMainstring, string tcSubstring, string tcClispecfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, int tnMasterstock, string tcClientNameFilter, int tnExcludeEConfirmation, string FileMiddleName, int p22, string tcOutputFormat, string RptLocation, string p25, string p26, int p27, int tnIncludelasclientstock, int tnCliforshortstockdays, int Create, int tntnBenToPoolActual, System.DateTime tdBentopoolenddate, string p33, string p34, System.AsyncCallback callback, object asyncState) {
+            return base.Channel.BeginCreateMarginBill(tdTodaydate, tdEnddate, tdVardate, tdBentopooldate, tnAngleselection, ReportName, tcClientfilter, tcMainstring, tcSubstring, tcClispecfilter, tnIncludePoastocks, tnScripvarmargin, tnPersonalstocks, tdT1receiptsdate, tnClearbalance, tnEntireexchange, tcExchangetype, tdMarketdate, tnMasterstock, tcClientNameFilter, tnExcludeEConfirmation, FileMiddleName, p22, tcOutputFormat, RptLocation, p25, p26, p27, tnIncludelasclientstock, tnCliforshortstockdays, Create, tntnBenToPoolActual, tdBentopoolenddate, p33, p34, callback, asyncState);
+        }
+
+        [System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced)]
+        public void EndCreateMarginBill(System.IAsyncResult result) {
+            base.Channel.EndCreateMarginBill(result);
+        }
+        
+        private System.IAsyncResult OnBeginCreateMarginBill(object[] inValues, System.AsyncCallback callback, object asyncState) {
+            System.DateTime tdTodaydate = ((System.DateTime)(inValues[0]));
+            System.DateTime tdEnddate = ((System.DateTime)(inValues[1]));
+            System.DateTime tdVardate = ((System.DateTime)(inValues[2]));
+            System.DateTime tdBentopooldate = ((System.DateTime)(inValues[3]));
+            int tnAngleselection = ((int)(inValues[4]));
+            string ReportName = ((string)(inValues[5]));
+            string tcClientfilter = ((string)(inValues[6]));
+            string tcMainstring = ((string)(inValues[7]));
+            string tcSubstring = ((string)(inValues[8]));
+            string tcClispecfilter = ((string)(inValues[9]));
+            int tnIncludePoastocks = ((int)(inValues[10]));
+            int tnScripvarmargin = ((int)(inValues[11]));
+            int tnPersonalstocks = ((int)(inValues[12]));
+            System.DateTime tdT1receiptsdate = ((System.DateTime)(inValues[13]));
+            int tnClearbalance = ((int)(inValues[14]));
+            int tnEntireexchange = ((int)(inValues[15]));
+            string tcExchangetype = ((string)(inValues[16]));
+            System.DateTime tdMarketdate = ((System.DateTime)(inValues[17]));
+            int tnMasterstock = ((int)(inValues[18]));
+            string tcClientNameFilter = ((string)(inValues[19]));
+            int tnExcludeEConfirmation = ((int)(inValues[20]));
+            string FileMiddleName = ((string)(inValues[21]));
+            int p22 = ((int)(inValues[22]));
+            string tcOutputFormat = ((string)(inValues[23]));
+            string RptLocation = ((string)(inValues[24]));
+            string p25 = ((string)(inValues[25]));
+            string p26 = ((string)(inValues[26]));
+            int p27 = ((int)(inValues[27]));
+            int tnIncludelasclientstock = ((int)(inValues[28]));
+            int tnCliforshortstockdays = ((int)(inValues[29]));
+            int Create = ((int)(inValues[30]));
+            int tntnBenToPoolActual = ((int)(inValues[31]));
+            System.DateTime tdBentopoolenddate = ((System.DateTime)(inValues[32]));
+            string p33 = ((string)(inValues[33]));
+            string p34 = ((string)(inValues[34]));
+            return this.BeginCreateMarginBill(tdTodaydate, tdEnddate, tdVardate, tdBentopooldate, tnAngleselection, ReportName, tcClientfilter, tcMainstring, tcSubstring, tcClispecfilter, tnIncludePoastocks, tnScripvarmargin, tnPersonalstocks, tdT1receiptsdate, tnClearbalance, tnEntireexchange, tcExchangetype, tdMarketdate, tnMasterstock, tcClientNameFilter, tnExcludeEConfirmation, FileMiddleName, p22, tcOutputFormat, RptLocation, p25, p26, p27, tnIncludelasclientstock, tnCliforshortstockdays, Create, tntnBenToPoolActual, tdBentopoolenddate, p33, p34, callback, asyncState);
+        }
+        
+        private object[] OnEndCreateMarginBill(System.IAsyncResult result) {
+            this.EndCreateMarginBill(result);
+            return null;
+        }
+        
+        private void OnCreateMarginBillCompleted(object state) {
+            if ((this.CreateMarginBillCompleted != null)) {
+                System.ServiceModel.ClientBase<DuplexService>.InvokeAsyncCompletedEventArgs e = ((System.ServiceModel.ClientBase<DuplexService>.InvokeAsyncCompletedEventArgs)(state));
+                this.CreateMarginBillCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs(e.Error, e.Cancelled, e.UserState));
+            }
+        }
+
+        public void CreateMarginBillAsync(System.DateTime tdTodaydate, System.DateTime tdEnddate, System.DateTime tdVardate, System.DateTime tdBentopooldate, int tnAngleselection, string ReportName, string tcClientfilter, string tcMainstring, string tcSubstring, string tcClispecfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, int tnMasterstock, string tcClientNameFilter, int tnExcludeEConfirmation, string FileMiddleName, int p22, string tcOutputFormat, string RptLocation, string p25, string p26, int p27, int tnIncludelasclientstock, int tnCliforshortstockdays, int Create, int tntnBenToPoolActual, System.DateTime tdBentopoolenddate, string p33, string p34) {
+            this.CreateMarginBillAsync(tdTodaydate, tdEnddate, tdVardate, tdBentopooldate, tnAngleselection, ReportName, tcClientfilter, tcMainstring, tcSubstring, tcClispecfilter, tnIncludePoastocks, tnScripvarmargin, tnPersonalstocks, tdT1receiptsdate, tnClearbalance, tnEntireexchange, tcExchangetype, tdMarketdate, tnMasterstock, tcClientNameFilter, tnExcludeEConfirmation, FileMiddleName, p22, tcOutputFormat, RptLocation, p25, p26, p27, tnIncludelasclientstock, tnCliforshortstockdays, Create, tntnBenToPoolActual, tdBentopoolenddate, p33, p34, null);
+        }
+        
+        public void CreateMarginBillAsync(System.DateTime tdTodaydate, System.DateTime tdEnddate, System.DateTime tdVardate, System.DateTime tdBentopooldate, int tnAngleselection, string ReportName, string tcClientfilter, string tcMainstring, string tcSubstring, string tcClispecfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, int tnMasterstock, string tcClientNameFilter, int tnExcludeEConfirmation, string FileMiddleName, int p22, string tcOutputFormat, string RptLocation, string p25, string p26, int p27, int tnIncludelasclientstock, int tnCliforshortstockdays, int Create, int tntnBenToPoolActual, System.DateTime tdBentopoolenddate, string p33, string p34, object userState) {
+            if ((this.onBeginCreateMarginBillDelegate == null)) {
+                this.onBeginCreateMarginBillDelegate = new System.ServiceModel.ClientBase<DuplexService>.BeginOperationDelegate(this.OnBeginCreateMarginBill);
+            }
+            if ((this.onEndCreateMarginBillDelegate == null)) {
+                this.onEndCreateMarginBillDelegate = new System.ServiceModel.ClientBase<DuplexService>.EndOperationDelegate(this.OnEndCreateMarginBill);
+            }
+            if ((this.onCreateMarginBillCompletedDelegate == null)) {
+                this.onCreateMarginBillCompletedDelegate = new System.Threading.SendOrPostCallback(this.OnCreateMarginBillCompleted);
+            }
+            base.InvokeAsync(this.onBeginCreateMarginBillDelegate, new object[] {
+                        tdTodaydate,
+                        tdEnddate,
+                        tdVardate,
+                        tdBentopooldate,
+                        tnAngleselection,
+                        ReportName,
+                        tcClientfilter,
+                        tcMainstring,
+                        tcSubstring,
+                        tcClispecfilter,
+                        tnIncludePoastocks,
+                        tnScripvarmargin,
+                        tnPersonalstocks,
+                        tdT1receiptsdate,
+                        tnClearbalance,
+                        tnEntireexchange,
+                        tcExchangetype,
+                        tdMarketdate,
+                        tnMasterstock,
+                        tcClientNameFilter,
+                        tnExcludeEConfirmation,
+                        FileMiddleName,
+                        p22,
+                        tcOutputFormat,
+                        RptLocation,
+                        p25,
+                        p26,
+                        p27,
+                        tnIncludelasclientstock,
+                        tnCliforshortstockdays,
+                        Create,
+                        tntnBenToPoolActual,
+                        tdBentopoolenddate,
+                        p33,
+                        p34}, this.onEndCreateMarginBillDelegate, this.onCreateMarginBillCompletedDelegate, userState);
+        }
+
         public System.Collections.Generic.List<string> MarginexcircallPDF(int tnLatestcircular, System.DateTime tdEnddate, string tcMainstring, string tcSubstring, string tcClispecfilter, System.DateTime tdTodaydate, System.DateTime tdBentopooldate, int tnAngleselection, string tcClientfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, System.DateTime tdVardate, int tnMasterstock, string tcClientNameFilter, int tnExcludeeconfirm, string FileMiddleName, int tnCustomreport, string reportTypeName, int tnPrintonlybounced, int tnPrintonlyFailures, int tnIgnoreinstitution, int tnMasterAsAddition, int tnBenToPoolActual, int tnSegment, System.Collections.Generic.List<string> XmlFileList, bool WhatsAppCall) {
             return base.Channel.MarginexcircallPDF(tnLatestcircular, tdEnddate, tcMainstring, tcSubstring, tcClispecfilter, tdTodaydate, tdBentopooldate, tnAngleselection, tcClientfilter, tnIncludePoastocks, tnScripvarmargin, tnPersonalstocks, tdT1receiptsdate, tnClearbalance, tnEntireexchange, tcExchangetype, tdMarketdate, tdVardate, tnMasterstock, tcClientNameFilter, tnExcludeeconfirm, FileMiddleName, tnCustomreport, reportTypeName, tnPrintonlybounced, tnPrintonlyFailures, tnIgnoreinstitution, tnMasterAsAddition, tnBenToPoolActual, tnSegment, XmlFileList, WhatsAppCall);
         }
