@@ -25,34 +25,6 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
 
         #region Events
 
-        private void btnClientRefresh_Click(object sender, MouseButtonEventArgs e)
-        {
-            try
-            {
-                if (dtpMarketDt.DateTime.Date != DateTime.MinValue.Date)
-                {
-                    // The POA date follows the colour returned for the market date. Red uses the
-                    // market date itself, Yellow uses the day before, and any other colour uses
-                    // two days before. If the colour is Red and the dates already match, the
-                    // else-if is skipped and the final else moves the POA date back two days.
-                    if (TalteTra.Helper.GetPoaDateColor(dtpMarketDt.DateTime) == "Red" && dtpPoaDt.DateTime.Date != dtpMarketDt.DateTime.Date)
-                    { dtpPoaDt.DateTime = dtpMarketDt.DateTime; }
-                    else if (TalteTra.Helper.GetPoaDateColor(dtpMarketDt.DateTime) == "Yellow")
-                    { dtpPoaDt.DateTime = dtpMarketDt.DateTime.AddDays(-1); }
-                    else
-                    { dtpPoaDt.DateTime = dtpMarketDt.DateTime.AddDays(-2); }
-                }
-                // The sales criteria are reset before the ledger reload, so the refreshed data
-                // does not use the criteria from the last query.
-                _salecreteria = new ClientSalesCreteria();
-                GetUserLedgerDetails();
-            }
-            catch (Exception ex)
-            {
-                MyMessageBox.ShowBox(ex.Message, AppControls.Helper.ERRORTITILE);
-            }
-        }
-
         private void chkEntrProd_Checked(object sender, RoutedEventArgs e)
         {
         }
@@ -68,37 +40,17 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
         void resetManagmentDayandCycle()
         {
         }
-        private void lkpClientCode_Closed(object sender, System.Windows.RoutedEventArgs e)
-        {
-            lkpClientCode.ToolTip = lkpClientCode.Text;
-
-            if (!string.IsNullOrWhiteSpace(lkpClientCode.GetKeyColumnValue))
-            {
-                // FirstOrDefault returns null when the code is not in the client list, and reading
-                // NAME then throws.
-                lkpClientCode.ToolTip += " - " + ContextManager.GetClientList().FirstOrDefault(x => x.OOWNCODE == lkpClientCode.GetKeyColumnValue).NAME;
-                if (_NSDLController.IsClearModeAvailable(new ClientMaster { Ownercode = lkpClientCode.GetKeyColumnValue }))
-                {
-                    cboSelectOption.SelectedIndex = (int)DashBoardOption.NsdlTransaction;
-                }
-                else
-                {
-                    cboSelectOption.SelectedIndex = (int)DashBoardOption.MarketValue;
-                }
-            }
-        }
-
         private void cboDervMethod_Closed(object sender, System.Windows.RoutedEventArgs e)
         {
         }
         private void lkpClientCode_PreviewKeyDown(object sender, KeyEventArgs e)
         {
 
-            // Enter only reloads the ledger when the lookup has a key value. An empty key skips
-            // the load.
-            if (e.Key == Key.Enter && lkpClientCode.GetKeyColumnValue != "")
+            // Enter reloads the client's details only when the lookup has a value. An empty value
+            // skips the load.
+            if (e.Key == Key.Enter && Convert.ToString(lkpClientCode.EditValue) != "")
             {
-                GetUserLedgerDetails();
+                GetClientDeails("", "");
             }
         }
 
@@ -106,25 +58,6 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
 
         private void cbcCBookSelectedIndexChanged(object sender, EventArgs e)
         {
-        }
-
-        private void cbcExchange_SelectedIndexChanged(object sender, EventArgs e)
-        {
-            if (cbcExchange != null && cbcExchange.SelectedIndex != -1)
-            {
-                Model.getExchangemaster cbcExchSelectedItem = cbcExchange.SelectedItem as Model.getExchangemaster;
-                Model.Booktype cbcBookTypeSelectedItem = cbcBookType.SelectedItem as Model.Booktype;
-                // A book type that is already chosen is kept. The list is only refilled while no
-                // book type with a code is selected.
-                if (cbcBookTypeSelectedItem != null && cbcBookTypeSelectedItem.Code.ToString() != "")
-                {
-                    return;
-                }
-                if (cbcExchSelectedItem == null) return;
-
-                cbcBookType.ItemsSource = ContextManager.GetBooktypes().Where(BookType => BookType.Code == cbcExchSelectedItem.CODE).ToList();
-                if (cbcBookType.Items.Count > 0) cbcBookType.SelectedIndex = 0;
-            }
         }
 
         private void MyLookUp_Loaded(object sender, RoutedEventArgs e)
