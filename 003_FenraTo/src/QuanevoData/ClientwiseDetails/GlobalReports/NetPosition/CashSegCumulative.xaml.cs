@@ -273,7 +273,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         private void PrintClick(bool tlZoom)
         {
             CashSegmentCumulativeFile _PrintWindow = new CashSegmentCumulativeFile(OptionType, this, cbcFirm.Text, cbcExchange.Text, cbcBookType.Text,
-                cboProduct.Text, spnSettlement.Text, spnSettleTo.Text, ddpFromDate.DateTime, ddpToDate.DateTime, tcBookType, _ClientFilter);
+                cboProduct.Text, spnSettlement.Text, spnSettleTo.Text, ddpFromDate.DateTime, ddpToDate.DateTime);
             _PrintWindow.ShowDialog();
         }
 
@@ -324,7 +324,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                 grConCashSegCul.ItemsSource = null;
                 objClient = ServiceFactory.CreateQuanevoDataClient();
                 objClient.getCashSegmentDetailsCompleted += new EventHandler<FenraTo.QueryDataProxy.getCashSegmentDetailsCompletedEventArgs>(objClient_getCashSegmentDetailsCompleted);
-                objClient.getCashSegmentDetailsAsync(tnEntireExchange, tnEntireExchange == 0 ? cbcExchange.Text : "", tnBookType, tnBookType == 0 ? tcBookType : "",
+                objClient.getCashSegmentDetailsAsync(tnEntireExchange, tcExchangeCode, tnBookType, tcBookType,
                     lnSettlementfrom, lnSettlementto, ldtFrom, ldtTo, tnIgnoreFirmnumber, objClientListCriteria.AngleSelection, 0, CurrentCompany.BackEnd,
                     string.Empty, string.Empty, tnIgnoreexchange, string.Empty, string.Empty, false, _ClientFilter, 0, tnMarkethistory, ldtMarket,
                     tcFirmFilter, tcProductfilter, tcScripFilter, tcOptionType, objClientListCriteria.EntireAccounts, string.Empty,
@@ -422,7 +422,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         {
             if (objClientListCriteria == null) objClientListCriteria = new CashSegmentClientEntitySC();
             SelectionCriteria(OptionType);
-            return tnEntireExchange + "~" + (tnEntireExchange == 1 ? "" : cbcExchange.Text) + "~" + tnBookType + "~" + tcBookType + "~"
+            return tnEntireExchange + "~" + tcExchangeCode + "~" + tnBookType + "~" + tcBookType + "~"
                 + lnSettlementfrom + "~" + lnSettlementto + "~" + Helper.year4Dig(ddpFromDate.DisplayText) + "~" + Helper.year4Dig(ddpToDate.DisplayText)
                 + "~" + 0 + "~" + " " + "~" + " " + "~" + " " + "~" + " " + "~" + " ";
         }
