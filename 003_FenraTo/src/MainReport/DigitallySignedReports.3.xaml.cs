@@ -106,12 +106,13 @@ int tnLatestcircular,
                 {
                     if (DeCompressor.ErrorHandle(eve.Error, "", null, ""))
                     {
-                        if (eve.Result != null)
+                        List<Model.MainReport> loMarginClients;
+                        if (eve.Result != null && DeCompressor.Execute(eve.Result, out loMarginClients))
                         {
-                            if (eve.Result.Count > 0)
+                            if (loMarginClients.Count > 0)
                             {
                                 mlistmarginstatus = new List<Model.EmailLogGrid>();
-                                foreach (Model.MainReport item in eve.Result)
+                                foreach (Model.MainReport item in loMarginClients)
                                 {
                                     mlistmarginstatus.Add(new Model.EmailLogGrid { ClientName = item.ClientName, GroupName = item.GroupName, ClientCode = item.ClientCode, Distance = item.Distance, AgeingDays = item.AgeingDays, TransDate = item.TransDate.ToString(), PANGIR = item.Pangir, Email = item.Email, EmailStatus = item.Emailstatus, SMS = item.SMS, SMSStatus = item.SMSstatus, CallTrace = item.CallTrace, CALTATRA = item.CALTATRA, NSE = item.NSE, NSECD = item.NSECD, NSX = item.NSX, NCDX = item.NCDX, NMCE = item.NMCE, NMCECD = item.NMCECD, NCHX = item.NCHX, Remarks = item.Remarks, Status = "Pending", StartTime = "", EndTime = "", TimeCompleted = "", TimeTaken = "", FileName = "N", SentType = 1, SentTo = "N", GroupCode = item.GroupCode, TransFrom = item.TransFrom, TransTo = item.TransTo, BranchCode = item.BranchCode, SubBroker = item.SubBroker, Trader = item.Trader, Participant = item.Participant, CustodialParticipant = item.CustodialParticipant, TotalCount = item.TotalCount, FileType = "N" });
                                 }
