@@ -22,6 +22,7 @@ using DevExpress.Printing;
 using DevExpress.Xpf.Printing;
 using TalteTra;
 using ConfigurationManager = System.Configuration.ConfigurationManager;
+using FenraTo.Web.Reports;
 
 namespace FenraTo.MainReport.StatutoryReports
 {
