@@ -538,6 +538,8 @@ namespace FenraTo.MainReports
         public void PrintStatement(string OptType, bool chkSingleLine, bool blwhatsappcall)
         {
             this.IsLoading = true;
+            // As for the e-mail, the registration numbers follow the current exchange selection.
+            objFilterCriteria.SebiNumber = CreateSebiNo();
             objReport = ServiceFactory.CreateMyReportsClient();
             objReport.GetFinancialReportNameCompleted += (s, e) =>
             {
