@@ -131,7 +131,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 // The document submission code comes from the Str2 column of the selected tblld
                 // row. The UCC service flag below uses Str3 of its own tblld row, so the column
                 // index differs per lookup.
-                var icDocsubmissioncode = cbopDocumentSubmitted.SelectedItemValue != null ? (((FenraTo.Model.tblld)cbopDocumentSubmitted.SelectedItemValue).Str2) : string.Empty;
+                var icDocsubmissioncode = cbopDocumentSubmitted.SelectedItemValue != null ? (((Model.tblld)cbopDocumentSubmitted.SelectedItemValue).Str2) : string.Empty;
                 // The occupation code is taken from _loOccupationCode, not from a control, so it
                 // must already be set before saving.
                 var icOccupationcode = _loOccupationCode;
@@ -142,7 +142,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 var icAnyotherinformation = txtanyother.Text;
                 // The AML category is the combo's Text, so the visible wording is what is saved.
                 var icAmlcategory = cboamlcategory.Text;
-                var icUCCservicerequired = cbouccrequired.SelectedItemValue != null ? (((FenraTo.Model.tblld)cbouccrequired.SelectedItemValue).Str3) : string.Empty;
+                var icUCCservicerequired = cbouccrequired.SelectedItemValue != null ? (((Model.tblld)cbouccrequired.SelectedItemValue).Str3) : string.Empty;
                 // The CIN flag is also the combo's Text.
                 var icCorporatehascinflag = cbocorflag.Text;
                 var icCorporatecin = txtcorcin.Text;
