@@ -243,8 +243,6 @@ namespace FenraTo.MainReport.StatutoryReports
             }
                 else
                 {
-                    EventHandler<FenraTo.MainReportProxy.getSttClientSearchCompletedEventArgs> getSttClientSearchCompletedHandler = null;
-                    EventHandler<FenraTo.ReportDataProxy.getSTTClientListCompletedEventArgs> getSTTClientListCompletedHandler = null;
                     if (OptionType == "ConsentNot1206" || OptionType == "ConsentNot1245" || OptionType == "ConsentNot1261")
                     {
                         #region ConsentNot1206 or ConsentNot1245 or ConsentNot1261
@@ -378,88 +376,27 @@ namespace FenraTo.MainReport.StatutoryReports
                         }
 
                         string st = lcStartClientCode.Trim() + lcEndClientCode.Trim() + lcStartClientName.Trim() + lcEndClientName.Trim();
+                        // The search state travels in SttClientSearchRequest, whose handlers take the
+                        // client search, the client list and the PDF generation in turn.
+                        SttClientSearchRequest loSearch = new SttClientSearchRequest
+                        {
+                            Selection = new AngleSelection { lnAngleSelection = lnAngleSelection, lnClientAngleSelection = lnClientAngleSelection, Owner = this },
+                            lcSegment = lcSegment, lcClientFilter = lcClientFilter, lcSubString = lcSubString, lcManualUSDSubString = lcManualUSDSubString,
+                            lnEntireExchange = lnEntireExchange, lcExchCode = lcExchCode, lnEntireBookType = lnEntireBookType, lcBookTypeFilter = lcBookTypeFilter,
+                            lnStartVallan = lnStartVallan, lnEndVallan = lnEndVallan, ldStDate = ldStDate, ldEdDate = ldEdDate,
+                            lcStartClientCode = lcStartClientCode, lcEndClientCode = lcEndClientCode, lcStartClientName = lcStartClientName, lcEndClientName = lcEndClientName,
+                            lcExchOperation = lcExchOperation, lnIgnoreconfirm = lnIgnoreconfirm
+                        };
                         if (string.IsNullOrEmpty(lcUDSstring) && string.IsNullOrEmpty(st))
                         {
                             _MainReport = ServiceFactory.CreateMainReportsClient();
                             _MainReport.getSttClientSearchAsync(tnReportType, lcManualUSDSubString, 0);
-                            _MainReport.getSttClientSearchCompleted += getSttClientSearchCompletedHandler ?? (getSttClientSearchCompletedHandler = (obj, e) =>
-                            {
-                                _MainReport.getSttClientSearchCompleted -= getSttClientSearchCompletedHandler;
-                                getSttClientSearchCompletedHandler = null;
-
-                                base.IsLoading = false;
-                                if (e.Error != null)
-                                    MessageHelper.Show(e.Error);
-                                else if (e.Result != null && e.Result.Tables.Count != 0)
-                                {
-                                    DataSet dtTemp = DeCompressor.UnZipDatasey(e.Result);
-
-                                    var reportModel = new ReportModel()
-                                    {
-                                        xmlSchema = FenraTo.Web.Reports.Resource.STTSearchClient,
-                                        ReportName = "STTSearchClient",
-                                        MasterResultDataSet = dtTemp,
-                                        DisplayName = OptionType == "ConsentNot1206" ? Resource.Consolidated1206STTClientBreakup : OptionType == "ConsentNot1245" ? Resource.ConsolidatedSTTSummarybasedonpresenceofSRTTC1245 : Resource.ConsolidatedSTTSummarybasedonpresenceofSRTTC1261
-                                    };
-
-                                    UC_ReportForm ucForm = new UC_ReportForm(new List<ReportModel> { reportModel }, this);
-                                    var reportParameters = dtpFromDate.DateTime.ToString("dd MMM yyyy") + "|" + dtpToDate.DateTime.ToString("dd MMM yyyy") + "|" + lcRange;
-
-                                    if (OptionType == "ConsentNot1206" || OptionType == "ConsentNot1245")
-                                        ucForm.AttachParameters(new string[] { ConfigurationManager.AppSettings["lcFilter_STT"] + "|" + lcManualUSDSubString,
-                                            ConfigurationManager.AppSettings["dFromDate_STT"] + "|" + dtpFromDate.DateTime.ToString("dd MMM yyyy"),
-                                            ConfigurationManager.AppSettings["dToDate_STT"] + "|" + dtpToDate.DateTime.ToString("dd MMM yyyy") });
-                                    else
-                                        ucForm.AttachParameters(new string[] { "lcFilter|" + lcManualUSDSubString, "dFromDate|" + dtpFOFromDate.DateTime.ToString("dd MMM yyyy"), "dToDate|" + dtpFOToDate.DateTime.ToString("dd MMM yyyy") });
-
-                                    STTAnnexurePrintOut.gSTTSearchClient = ucForm;
-                                    ucForm.Quit += new EventHandler((rptobj, rptdata) => { STTAnnexurePrintOut.gSTTSearchClient = null; });
-                                }
-                                else
-                                {
-                                    MessageHelper.Show("No Client found with the given information");
-                                }
-                            });
+                            _MainReport.getSttClientSearchCompleted += loSearch.OnSttClientSearchCompleted;
                         }
                         else
                         {
                             _ReportProxy = ServiceFactory.CreateMyReportsClient();
-                            _ReportProxy.getSTTClientListCompleted += getSTTClientListCompletedHandler ?? (getSTTClientListCompletedHandler = (obj, _ReportProxy_SttTreservclientCompleted) =>
-                            {
-                                _ReportProxy.getSTTClientListCompleted -= getSTTClientListCompletedHandler;
-                                getSTTClientListCompletedHandler = null;
-
-                                base.IsLoading = false;
-                                if (_ReportProxy_SttTreservclientCompleted.Error != null)
-                                    MessageHelper.Show(_ReportProxy_SttTreservclientCompleted.Error);
-                                else if (_ReportProxy_SttTreservclientCompleted.Result != null && _ReportProxy_SttTreservclientCompleted.Result.Tables.Count != 0)
-                                {
-                                    DataSet dtTemp = DeCompressor.UnZipDatasey(_ReportProxy_SttTreservclientCompleted.Result);
-                                    var reportModel = new ReportModel()
-                                    {
-                                        xmlSchema = FenraTo.Web.Reports.Resource.STTSearchClient,
-                                        ReportName = "STTSearchClient",
-                                        MasterResultDataSet = dtTemp,
-                                        DisplayName = OptionType == "ConsentNot1206" ? Resource.Consolidated1206STTClientBreakup : OptionType == "ConsentNot1245" ? Resource.ConsolidatedSTTSummarybasedonpresenceofSRTTC1245 : Resource.ConsolidatedSTTSummarybasedonpresenceofSRTTC1261
-                                    };
-
-                                    UC_ReportForm ucForm = new UC_ReportForm(new List<ReportModel> { reportModel }, this);
-
-                                    if (OptionType == "ConsentNot1206" || OptionType == "ConsentNot1245")
-                                        ucForm.AttachParameters(new string[] { ConfigurationManager.AppSettings["lcFilter_STT"] + "|" + lcManualUSDSubString,
-                                            ConfigurationManager.AppSettings["dFromDate_STT"] + "|" + dtpFromDate.DateTime.ToString("dd MMM yyyy"),
-                                            ConfigurationManager.AppSettings["dToDate_STT"] + "|" + dtpToDate.DateTime.ToString("dd MMM yyyy") });
-                                    else
-                                        ucForm.AttachParameters(new string[] { "lcFilter|" + lcManualUSDSubString, "dFromDate|" + dtpFOFromDate.DateTime.ToString("dd MMM yyyy"), "dToDate|" + dtpFOToDate.DateTime.ToString("dd MMM yyyy") });
-
-                                    STTAnnexurePrintOut.gSTTSearchClient = ucForm;
-                                    ucForm.Quit += new EventHandler((rptobj, rptdata) => { STTAnnexurePrintOut.gSTTSearchClient = null; });
-                                }
-                                else
-                                {
-                                    MessageHelper.Show("No Client found with the given information");
-                                }
-                            });
+                            _ReportProxy.getSTTClientListCompleted += loSearch.OnSttClientListCompleted;
                             _ReportProxy.getSTTClientListAsync(lnAngleSelection, lnClientAngleSelection, 0, lcManualUSDSubString, lcClientFilter, lnEntireExchange,
                                           lcExchCode, lnEntireBookType, lcBookTypeFilter, lnStartVallan, lnEndVallan, ldStDate, ldEdDate,
                                       lcStartClientCode, lcEndClientCode, lcStartClientName, lcEndClientName, lcExchOperation, lnIgnoreconfirm, dtpFOFromDate.DateTime, dtpFOToDate.DateTime);
