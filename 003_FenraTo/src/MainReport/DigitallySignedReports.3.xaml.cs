@@ -150,7 +150,7 @@ int tnLatestcircular,
                                         // The first digital-list call passes 0 and 1 to start
                                         // generation. DuplexMarginstatus_PDFCompleted makes a
                                         // second call with 1 and 0 to collect the result.
-                                        initclient.MarginclientdigitallistAsync(tdTodaydate, tminusTrasdate, 0, 1, ReportName, "", tnExcludeEConfirmation, "Ld", RptLocation, "", tnPrintonlybounced, tnPrintonlyFailures, tnIgnoreinstitution, tminusVardate, 1);
+                                        initclient.MarginclientdigitallistAsync(tdTodaydate, tdEnddate, 0, 1, ReportName, "", tnExcludeEConfirmation, "Ld", RptLocation, "", tnPrintonlybounced, tnPrintonlyFailures, tnIgnoreinstitution, tdVardate, 1);
                                     }
                                     else
                                     {
