@@ -21,23 +21,6 @@ namespace FenraTo
     public partial class Ageingacrossyear : BaseControl, IBaseControl
     {
         #region Events
-        public class modDates
-        {
-            DateTime _Sdate;
-            DateTime _Edate;
-
-            public DateTime Sdate
-            {
-                get { return _Sdate; }
-                set { _Sdate = value; }
-            }
-
-            public DateTime Edate
-            {
-                get { return _Edate; }
-                set { _Edate = value; }
-            }
-        }
 
         #endregion
         #region Ageing Across Year Save Load  Events

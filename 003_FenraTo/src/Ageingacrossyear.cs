@@ -21,6 +21,24 @@ namespace FenraTo
     /// </summary>
     public partial class Ageingacrossyear : BaseControl, AppControls.IBaseControl
     {
+        public class modDates
+        {
+            DateTime _Sdate;
+            DateTime _Edate;
+
+            public DateTime Sdate
+            {
+                get { return _Sdate; }
+                set { _Sdate = value; }
+            }
+
+            public DateTime Edate
+            {
+                get { return _Edate; }
+                set { _Edate = value; }
+            }
+        }
+
         #region Declaration
 
         private MainReportProxy.MainReportsServiceClient _MainReportProxy = null;
