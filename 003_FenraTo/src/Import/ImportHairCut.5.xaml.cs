@@ -532,38 +532,8 @@ namespace FenraTo.Import
             if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
             {
                 ConfirmationWindow dlgPool = new ConfirmationWindow("Would you Wish To Download the Var Margin file ?", "Confirmation Window");
-                dlgPool.WorkDone += new FenraTo.Common.ConfirmationWindow.WorkDoneEventHandler(delegate(bool CompletedWork)
-                {
-                    if (CompletedWork == true)
-                    {
-                        IsLoading = true;
-                        #region Download File
-                        #region Non Prime WEbCleintProxy
-                        WebClientClient loWebClientApp = new WebClientClient();
-                        loWebClientApp.GetCompleted += new EventHandler<Get_WebClient_FileCompletedEventArgs>(delegate(object clientSender, Get_WebClient_FileCompletedEventArgs clientE)
-                        #endregion
-                        {
-                            IsLoading = false;
-                            if (!string.IsNullOrWhiteSpace(clientE.Result.DownloadMessage))
-                            {
-                                MessageHelper.Show(clientE.Result.DownloadMessage, "File Download", "Alert");
-                            }
-                            else
-                                if ((clientE.Result.FileArray == null) || (clientE.Result.FileArray.Count() == 0) || ((clientE.Result.FileArray.First() == null) || (clientE.Result.FileArray.First().Length == 0)))
-                                {
-                                    MessageHelper.Show("File is does not exists " + clientE.Result.CfileName, "File Download", "Alert");
-                                }
-                                else
-                                {
-                                    ExportFile exportBackup = new ExportFile();
-                                    exportBackup.FileNames(clientE.Result.FileArray, clientE.Result.CfileName, string.Empty);
-                                }
-                        });
-                        System.IO.FileInfo loFile = new FileInfo(e.Result.FileName);
-                        loWebClientApp.GetAsync(loFile.Name.ToString(), loFile.DirectoryName, null);
-                        #endregion
-                    }
-                });
+                VarMarginFileSaver saver = new VarMarginFileSaver { e = e };
+                dlgPool.WorkDone += saver.Save;
                 dlgPool.Show();
             }
         }

@@ -159,19 +159,8 @@ namespace FenraTo.Import
 
                 this.grdImportData.ItemsSource = _listNSEPrn;
                 ConfirmationWindow _confirmationWindow = new ConfirmationWindow("Would you Wish To Save the NSE Prn file ?", "Confirmation Window");
-                // The grid already shows the data. Saving only happens through the export preview
-                // when the user answers Yes; "A" is passed where other conversions pass a
-                // last-transaction value.
-                _confirmationWindow.WorkDone += res =>
-                {
-                    if (res)
-                    {
-                        ShowExportPreview _ShowExportPreview = new ShowExportPreview();
-                        _ShowExportPreview.lsErrorCode = lsErrorCode;
-                        _ShowExportPreview.ShowData(_listNSEPrn, "Import", OptionName, _File, lcSchemeWise, "A");
-                    }
-
-                };
+                // The grid already shows the data; the file is saved only when the user answers Yes.
+                _confirmationWindow.WorkDone += new NsePrnFileSaver { e = e }.Save;
                 _confirmationWindow.Show();
             }
         }
@@ -197,18 +186,7 @@ namespace FenraTo.Import
                 _FilteredList = _listRCBCL.Where(p => p.NQUANTITY > 0).ToList();
                 this.grdImportData.ItemsSource = _FilteredList;
                 ConfirmationWindow _confirmationWindow = new ConfirmationWindow("Would you Wish To Save the RCBDL file ?", "Confirmation Window");
-                _confirmationWindow.WorkDone += res =>
-                {
-                    if (res)
-                    {
-                        ShowExportPreview _ShowExportPreview = new ShowExportPreview();
-                        _ShowExportPreview.lsErrorCode = lsErrorCode;
-                        // lcLastTran comes back with the service result and goes to the preview,
-                        // together with the scheme-wise flag the screen chose.
-                        _ShowExportPreview.ShowData(_FilteredList, "Import", OptionName, _File, lcSchemeWise, e.lcLastTran);
-                    }
-
-                };
+                _confirmationWindow.WorkDone += new RcbdlConversionFileSaver { e = e }.Save;
 
 
                 _confirmationWindow.Show();
@@ -219,8 +197,7 @@ namespace FenraTo.Import
         }
 
         /// <summary>
-        /// ARBDL conversion works like the RCBDL one, but always passes "A" in place of the
-        /// scheme-wise flag.
+        /// ARBDL conversion works like the RCBDL one.
         /// </summary>
         void loWebSrv_getARBDLConversionCompleted(object sender, FenraTo.ImportProxy.getARBDLConversionCompletedEventArgs e)
         {
@@ -237,16 +214,7 @@ namespace FenraTo.Import
                 _FilteredList = _listRCBCL.Where(p => p.NQUANTITY > 0).ToList();
                 this.grdImportData.ItemsSource = _FilteredList;
                 ConfirmationWindow _confirmationWindow = new ConfirmationWindow("Would you Wish To Save the ARBDL file ?", "Confirmation Window");
-                _confirmationWindow.WorkDone += res =>
-                {
-                    if (res)
-                    {
-                        ShowExportPreview _ShowExportPreview = new ShowExportPreview();
-                        _ShowExportPreview.lsErrorCode = lsErrorCode;
-                        _ShowExportPreview.ShowData(_FilteredList, "Import", OptionName, _File, "A", e.lcLastTran);
-                    }
-
-                };
+                _confirmationWindow.WorkDone += new ArbdlConversionFileSaver { e = e }.Save;
 
 
                 _confirmationWindow.Show();

@@ -229,16 +229,7 @@ namespace FenraTo.Import
         {
             grdImportData.ItemsSource = _listFOBanScrip;
             ConfirmationWindow CnfWindow = new ConfirmationWindow("Would you Wish To Save the FO Ban Scrip file ?", "Confirmation Window");
-            CnfWindow.WorkDone += delegate(bool IsOk)
-            {
-                if (IsOk)
-                {
-                    this.IsLoading = true;
-                    this.FileHandling(TransactionUpload.Import, _listFOBanScrip, txtPathofVarFile.Text, vFileDetail.ZipName,
-                    vFileDetail.ZipStream);
-                    this.IsLoading = false;
-                }
-            };
+            CnfWindow.WorkDone += new ZipFileSaver { vFileDetail = vFileDetail }.Save;
             CnfWindow.Show();
 
         }
