@@ -709,7 +709,7 @@ namespace FenraTo.QuanevoData
             ListStockRecoZoom = new List<StockRecoZoom>();
             // The grid is filled only when there is no service error and the result decompresses.
             // Otherwise DeCompressor shows the message.
-            if (DeCompressor.ErrorHandle(e.Error, MessageHelper._errmsg, null, MessageWindow._error) && DeCompressor.Execute(e.Result, out ListStockRecoZoom, true, MessageHelper._unCompMSG, ""))
+            if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out ListStockRecoZoom, true, "", ""))
             {
                 loStockRecoDetailsZoom.grdStockRecoZoom.ItemsSource = ListStockRecoZoom;
                 this.AddTabItem(loStockRecoDetailsZoom, string.Format("{0} - Zoom Window", this.TitleHint));
@@ -726,7 +726,7 @@ namespace FenraTo.QuanevoData
             BtnEnableDisable(true, true);
             EnableDisable(true);
             FillStockRecoBenToDelSC = new List<StockRecoBenToDelSC>();
-            if (DeCompressor.ErrorHandle(e.Error, MessageHelper._errmsg, null, MessageWindow._error) && DeCompressor.Execute(e.Result, out FillStockRecoBenToDelSC, true, MessageHelper._unCompMSG, ""))
+            if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out FillStockRecoBenToDelSC, true, "", ""))
             {
                 grdStockReco.ItemsSource = FillStockRecoBenToDelSC;
                 ToolTipService.SetToolTip(grvwStockReco, "Double Click to Zoom Details");
@@ -744,7 +744,7 @@ namespace FenraTo.QuanevoData
             BtnEnableDisable(true, true);
             EnableDisable(true);
             FillStockViolation = new List<StockViolationSC>();
-            if (DeCompressor.ErrorHandle(e.Error, MessageHelper._errmsg, null, MessageWindow._error) && DeCompressor.Execute(e.Result, out FillStockViolation, true, MessageHelper._unCompMSG, ""))
+            if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out FillStockViolation, true, "", ""))
             {
                 this.grdStockReco.ItemsSource = FillStockViolation;
             }
@@ -765,21 +765,21 @@ namespace FenraTo.QuanevoData
                 navCrud.EnableButton(ButtonType.Excel, true);
                 if (e.Result != null)
                 {
-                    if (DeCompressor.ErrorHandle(e.Error, MessageHelper._errmsg, null, MessageWindow._error))
+                    if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
                     {
-                        // Only Print, Preview and PDF indexes produce output here. Any other index
-                        // does nothing after a successful call.
-                        if (_PrintOptionsSC.OutputIndex == (int)PrintOutputSC.Print)
+                        // Only the Printer, File and Dos Preview indexes produce output here. Any
+                        // other index does nothing after a successful call.
+                        if (_PrintOptionsSC.OutputIndex == (int)PrintOutputSC.Printer)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintFactory.PrintOutput.LSPrint);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintFactory.ePrintMode.PrintDirect);
                         }
-                        else if (_PrintOptionsSC.OutputIndex == (int)PrintOutputSC.Preview)
+                        else if (_PrintOptionsSC.OutputIndex == (int)PrintOutputSC.File)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintFactory.PrintOutput.LSPreview);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintFactory.ePrintMode.DosFile);
                         }
-                        else if (_PrintOptionsSC.OutputIndex == (int)PrintOutputSC.ExportToPDF)
+                        else if (_PrintOptionsSC.OutputIndex == (int)PrintOutputSC.DosPreview)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintFactory.PrintOutput.LSExportTOPDF);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintFactory.ePrintMode.DosPreview);
                         }
                     }
                 }

@@ -144,14 +144,14 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 {
                     if (TextSelected != null)
                     {
-                        // Grid cell values are serialized, and the decoded value may be one code
-                        // or a list of codes. A row is kept when its exchange and DSTRING both
-                        // match, and rows with an empty or null DDATE1 are always dropped.
+                        // The grid cell holds one code (or a list of codes). A row is kept when its
+                        // exchange and DSTRING both match, and rows with an empty or null DDATE1
+                        // are always dropped.
                         var loFilteredDematCDSLTab = _DematCDSLTab.Where(x => x.DDATE1 != "" && x.DDATE1 != null && 
-                            (DeCompressor.Deserialize(TextSelected) is string && Convert.ToString(x.CEXCHANGE) == Convert.ToString(DeCompressor.Deserialize(TextSelected))
-                            || (DeCompressor.Deserialize(TextSelected) is IList) && ((IList)DeCompressor.Deserialize(TextSelected)).Contains(x.CEXCHANGE))
-                            && (DeCompressor.Deserialize(TextSelected1) is string && Convert.ToString(x.DSTRING) == Convert.ToString(DeCompressor.Deserialize(TextSelected1))
-                            || (DeCompressor.Deserialize(TextSelected1) is IList) && ((IList)DeCompressor.Deserialize(TextSelected1)).Contains(x.DSTRING))).ToList();
+                            (((object)TextSelected) is string && Convert.ToString(x.CEXCHANGE) == Convert.ToString(((object)TextSelected))
+                            || (((object)TextSelected) is IList) && ((IList)((object)TextSelected)).Contains(x.CEXCHANGE))
+                            && (((object)TextSelected1) is string && Convert.ToString(x.DSTRING) == Convert.ToString(((object)TextSelected1))
+                            || (((object)TextSelected1) is IList) && ((IList)((object)TextSelected1)).Contains(x.DSTRING))).ToList();
 
                         if (loFilteredDematCDSLTab != null && loFilteredDematCDSLTab.Count > 0)
                         {
@@ -175,10 +175,10 @@ namespace FenraTo.SystemSupport.ImportDataFile
                     {
                         // Uses the same matching rules as the CDSL filter above.
                         var loFilteredDematNSDLTab = _DematNSDLTab.Where(x => x.DDATE1 != "" && x.DDATE1 != null 
-                            && (DeCompressor.Deserialize(TextSelected) is string && Convert.ToString(x.CEXCHANGE) == Convert.ToString(DeCompressor.Deserialize(TextSelected))
-                            || (DeCompressor.Deserialize(TextSelected) is IList) && ((IList)DeCompressor.Deserialize(TextSelected)).Contains(x.CEXCHANGE))
-                            && (DeCompressor.Deserialize(TextSelected1) is string && Convert.ToString(x.DSTRING) == Convert.ToString(DeCompressor.Deserialize(TextSelected1))
-                            || (DeCompressor.Deserialize(TextSelected1) is IList) && ((IList)DeCompressor.Deserialize(TextSelected1)).Contains(x.DSTRING))).ToList();
+                            && (((object)TextSelected) is string && Convert.ToString(x.CEXCHANGE) == Convert.ToString(((object)TextSelected))
+                            || (((object)TextSelected) is IList) && ((IList)((object)TextSelected)).Contains(x.CEXCHANGE))
+                            && (((object)TextSelected1) is string && Convert.ToString(x.DSTRING) == Convert.ToString(((object)TextSelected1))
+                            || (((object)TextSelected1) is IList) && ((IList)((object)TextSelected1)).Contains(x.DSTRING))).ToList();
 
                         if (loFilteredDematNSDLTab != null && loFilteredDematNSDLTab.Count > 0)
                         {
