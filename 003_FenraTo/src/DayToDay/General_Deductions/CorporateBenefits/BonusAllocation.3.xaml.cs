@@ -357,7 +357,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                 {
                     lcCompany = "Company De-Merger";
                     loholding = (grConDpDetails.ItemsSource as ObservableCollection<BonusallocationSC>).ToList();
-                    double ncScrip = (from p in loholding select p.NValuationper).Sum();
+                    double ncScrip = (from p in loholding select Convert.ToDouble(p.NValuationper)).Sum();
                     // An exact double comparison: percentages such as 33.33 + 33.33 + 33.34 can
                     // add up to a value a tiny bit off 100 and be rejected.
                     if (!ncScrip.Equals(100))
