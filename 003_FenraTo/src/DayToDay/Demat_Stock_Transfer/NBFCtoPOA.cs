@@ -465,7 +465,8 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
         private void chkallSelctn_EditValueChanged(object sender, DevExpress.Xpf.Editors.EditValueChangedEventArgs e)
         {
 
-            // Only checking the box marks rows. Unchecking it does not clear NSTKPICKUP.
+            // Only checking the box marks rows: each gets its permissible quantity as NSTKPICKUP (the
+            // value the quantity check resets an entry to). Unchecking it does not clear NSTKPICKUP.
             if (FormType == "Beneficiary" && listBentoBen.Count > 0 && (bool)e.NewValue)
             {
                 List<BentoBendetails> listBentoBenTem = new List<BentoBendetails>();
@@ -475,9 +476,9 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 for (int i = 0; i < gridnbfctopoa.VisibleRowCount; i++)
                     listBentoBenTem.Add(gridnbfctopoa.GetRow(i) as BentoBendetails);
 
-                listBentoBenTem.Select(x => x).ToList().ForEach(x => x.NSTKPICKUP = true);
+                listBentoBenTem.Select(x => x).ToList().ForEach(x => x.NSTKPICKUP = param.tnNormalTransfer == 1 ? x.NMISMATCHQTY + x.NSTKAVAILABLE : x.NMISMATCHQTY);
 
-                // Rebinds the full list so the flags set on the visible rows are displayed.
+                // Rebinds the full list so the quantities set on the visible rows are displayed.
                 gridnbfctopoa.ItemsSource = listBentoBen;
                 gridnbfctopoa.RefreshData();
 
