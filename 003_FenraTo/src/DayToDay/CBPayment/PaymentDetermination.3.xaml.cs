@@ -120,9 +120,9 @@ namespace FenraTo.DayToDay.CBPayment
                             // taxable. The rate is the user's NTAXRATE when CTAXCODE is "NA",
                             // otherwise 14 percent. Example: adhoc 100 at 14 gives tax 14.00, so
                             // approved is 114 if at least 114 was requested, else 0.
-                            if (app.objUTGENPRODCUST.CPARAMETER13 < 6 && obj.lTaxable == true)
+                            if (objUTGENPRODCUST.CPARAMETER13 < 6 && obj.lTaxable == true)
                             {
-                                obj.NSERVICETAX = obj.NADHOCCHARGES * ((app.user.CTAXCODE == "NA") ? Convert.ToDouble(app.user.NTAXRATE) : 14) / 100.00;
+                                obj.NSERVICETAX = obj.NADHOCCHARGES * ((user.CTAXCODE == "NA") ? Convert.ToDouble(user.NTAXRATE) : 14) / 100.00;
                                 // Tax is rounded to 2 decimals before comparing, and the amount is
                                 // all or nothing: a request smaller than adhoc plus tax approves
                                 // 0, not the request.
@@ -138,7 +138,7 @@ namespace FenraTo.DayToDay.CBPayment
                                 // approved amount outright, even above the request. Example: adhoc
                                 // 500, request 800, balance 1200 gives 1200. Otherwise approved is
                                 // capped at the balance: the same row with balance 300 gives 300.
-                                if (ApplicationSettings.GetParameterValue("CPARAMETER18") == "Transfer Limit - Equal to Credit Balance")
+                                if (GetParameterValue("CPARAMETER18") == "Transfer Limit - Equal to Credit Balance")
                                 {
                                     if (obj.NCRBAL > 0)
                                     {
