@@ -124,6 +124,38 @@ namespace FenraTo.CustomControl
             controlFailedContext.ProgressValue = 0;
             controlSuccessContext.ProgressValue = 0;
         }
+
+        /// <summary>
+        /// Points the send-status columns at the fields of the rows the given report hands in.
+        /// The margin run's rows (DigitallySignedReports) carry ClientCode, ClientName, BranchCode,
+        /// Status, Remarks and FileName; any other report keeps the columns of the XAML.
+        /// </summary>
+        public void IntializeValuecolumn(string ReportType)
+        {
+            if (ReportType == "Margin")
+            {
+                gceClientCode.FieldName = "ClientCode";
+                gceClientName.FieldName = "ClientName";
+                gceBranchName.FieldName = "BranchCode";
+                gceSendStatus.FieldName = "Status";
+                gceErrorDescription.FieldName = "Remarks";
+                gceFileName.FieldName = "FileName";
+            }
+        }
+
+        /// <summary>
+        /// Shows on the chart how many report slots stand in each file status (Processing,
+        /// Completed, No data available ...).
+        /// </summary>
+        public void UpdateChart_Margin(List<PDFStatus> pdfStatuslist)
+        {
+            if (chart == null || pdfStatuslist == null)
+                return;
+            series.ArgumentDataMember = "Key";
+            series.ValueDataMember = "Value";
+            chart.DataSource = null;
+            chart.DataSource = pdfStatuslist.GroupBy(x => x.FileStatus ?? "").Select(x => new KeyValuePair<string, int>(x.Key, x.Count())).ToList();
+        }
         public void ActionControl()
         {
             ActControl.ExportToExcelFunc = ExportToExcel;
