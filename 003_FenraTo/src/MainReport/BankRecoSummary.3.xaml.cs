@@ -138,12 +138,12 @@ namespace FenraTo.MainReport
             List<BankrecoSummarySC> lstbankrecosum = grdDynamic.ItemsSource as List<BankrecoSummarySC>;
             double dtot = 0;
             if (lstbankrecosum != null && lstbankrecosum.Count > 0)
-                dtot = lstbankrecosum.Sum(x => x.NFUNDTOTRF);
+                dtot = (double)lstbankrecosum.Sum(x => x.NFUNDTOTRF);
             double dfund1 = Convert.ToDouble(ntxtFundAmt.Text) - dtot;
             if (tcOption.Equals("brSegregatio2975") || tcOption.Equals("brSegregatio2977"))
             {
                 if (lstbankrecosum != null && lstbankrecosum.Count > 0)
-                    dtot = lstbankrecosum.Sum(x => x.NFUNDTOWITHDRAW);
+                    dtot = (double)lstbankrecosum.Sum(x => x.NFUNDTOWITHDRAW);
                 // For withdraw options the fund amount is negated and the withdraw total is added
                 // back. For example, fund 1000 and withdrawals of 300 give dfund1 = -700 and dtot
                 // = -300, so the combined figure is -1000.
