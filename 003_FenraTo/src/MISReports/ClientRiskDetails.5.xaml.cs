@@ -271,8 +271,8 @@ namespace FenraTo.MISReports
             }
         }
         /// <summary>
-        /// Serializes and compresses _lstSaveRecClient, uploads it, then reads back the file the
-        /// service names and saves the template details with its first entry.
+        /// Serializes and compresses _lstSaveRecClient and uploads it; the upload's completed
+        /// handler saves the risk details with the uploaded file's name.
         /// </summary>
         private void CreateFile()
         {
@@ -298,26 +298,12 @@ namespace FenraTo.MISReports
             fileName = string.Format("{0}{1}", rand.Next(1, 1000000), System.Convert.ToString(DateTime.UtcNow.TimeOfDay).Replace(":", "").Replace(".", "")) + ".txt";
             Byte[] bytearrca = ServerSerialization.Client.Serialize(_lstSaveRecClient);
             var compressByte = DeCompressor.GetCompressedByteArray(bytearrca);
-            // The upload and read-back run later on the UI thread, after CreateFile has returned,
-            // so IsLoading stays true until they finish.
-            this.Dispatcher.BeginInvoke(new Action(() =>
-            {
-                // The service returns the name to read. That name replaces fileName and is opened
-                // relative to the working directory under TrdOprClientLib.
-                fileName = mServiceRef.InsertClientRiskTemplateStream(compressByte, CurrCRUDState, fileName);
-                FileStream sr = new FileStream(@"TrdOprClientLib\" + fileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite);
-                ArrayList arrLst = ServerSerialization.Client.Deserialize(sr) as ArrayList;
-                // Only element 0 of the deserialized list is passed, together with the detail
-                // string built in SaveClick.
-                mServiceRef.SaveClientRiskTemplate_LastNew(
-                                Convert.ToString(arrLst[0]),
-                                icRiskTemplateDetails);
-                // The transaction is cancelled and Save is disabled only after both service calls
-                // have returned without throwing.
-                crud.CancelTransaction();
-                crud.SetEnable(AppControls.ButtonType.Save, false);
-                IsLoading = false;
-            }));
+            // The upload runs on its own; oUploader_FileUploadCompleted saves the details with the uploaded
+            // file's name, so IsLoading stays true until the save returns.
+            oUploader = new Uploader(fileName, compressByte);
+            oUploader.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(oUploader_UploadError);
+            oUploader.FileUploadCompleted += new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(oUploader_FileUploadCompleted);
+            oUploader.StartUpload();
         }
 
         #region Methods
