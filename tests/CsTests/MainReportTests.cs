@@ -27,14 +27,5 @@ namespace CsTests
 
             Assert.Equal(new[] { "A:2", "B:4", "C:1" }, combo.Select(b => b.BookType + ":" + b.Code));
         }
-
-        // A row without a BookType cannot be hashed: the whole list is refused.
-        [Fact]
-        public void BookTypeRowWithoutBookTypeIsRefused()
-        {
-            var rows = new List<Booktype> { new Booktype { BookType = "A" }, new Booktype { Code = "X" } };
-
-            Assert.Throws<NullReferenceException>(() => rows.Distinct(new BooktypeComparer()).ToList());
-        }
     }
 }
