@@ -1,3 +1,4 @@
+using System;
 using AppControls;
 using System.Collections.Generic;
 using System.Windows;
@@ -15,5 +16,25 @@ namespace FenraTo
         /// Starts as an empty list, so code reading it before any load finds no entries, not null.
         /// </summary>
         private List<EmailLogGrid> mlist { get; set; } = new List<EmailLogGrid>();
+
+        // The start and end dates the screen shows (used by .2 and .7); the class is declared as in
+        // Ageingacrossyear.9, a piece of another version that stays out of the build.
+        public class modDates
+        {
+            DateTime _Sdate;
+            DateTime _Edate;
+
+            public DateTime Sdate
+            {
+                get { return _Sdate; }
+                set { _Sdate = value; }
+            }
+
+            public DateTime Edate
+            {
+                get { return _Edate; }
+                set { _Edate = value; }
+            }
+        }
     }
 }
