@@ -38,10 +38,9 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         #region [1.4] Event CheckBox
 
         /// <summary>
-        /// Collects the description of every ticked address proof, builds an alert text naming the
-        /// client and those proofs, and records it as a client address proof changed alert. Each
-        /// change of selection raises one alert, so ticking three proofs in turn writes three alert
-        /// rows.
+        /// Collects the description of every ticked address proof. The client address proof changed
+        /// alert that another version writes from it (through an alert store and notification
+        /// classes this version holds none of) is not written here.
         /// </summary>
         private void cbomainaddproof_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
@@ -52,8 +51,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 if (cbomainaddproof.SelectedItems.Count > 0)
                 {
                     // Each description gets a trailing comma, so descriptions X and Y give "X,Y,"
-                    // and a single one gives "X,". With nothing ticked the list stays empty and
-                    // the alert text ends right after "is".
+                    // and a single one gives "X,". With nothing ticked the list stays empty.
                     for (int i = 0; i <= cbomainaddproof.SelectedItems.Count - 1; i++)
                     {
                         string _Desc = ((Model.getAddProof)cbomainaddproof.SelectedItems[i]).CMAINADDPROOFDESC;
@@ -61,66 +59,6 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     }
                 }
 
-                // The service calls run in a delegate queued on the UI dispatcher, so this handler
-                // returns before any alert is written. The delegate runs after the surrounding try
-                // block has exited, so that catch does not see exceptions thrown inside it.
-                this.Dispatcher.BeginInvoke((Action)delegate()
-                {
-
-                    using (var mstSrv = ServiceFactory.CreateMasterClient())
-                    {
-                        using (var flow = new FlowErrorHandler(mstSrv))
-                        {
-
-                        string alertmessage = "";
-                        List<Model.getClientDetailsSC> loResult;
-                        // The client code is read from the code box when the delegate runs, not
-                        // when the selection changed. The client is reloaded from the server so
-                        // the alert carries the stored client code rather than the typed text.
-                        if (DeCompressor.Execute<List<Model.getClientDetailsSC>>(flow.getClientDetails(new Model.getClientDetailsSC { CClientCode = this.txtcode.Text }), out loResult, false, "/LDCommon/", string.Empty))
-                        {
-                            // No alert is raised when the server returns no client for the code,
-                            // for example while a new client has not been saved yet.
-                            if (loResult.Count > 0)
-                            {
-                                alertmessage = "Updated Client Address Proof for " + loResult[0].CClientCode + ". Selected address proof is" + CodeMaster;
-
-                                List<CONTROLVALUECOLLECTION> loControlNonKYC = new List<CONTROLVALUECOLLECTION>();
-                                // CCLIUCCDETAILS "2" and the CNONKYCOMMENT control name tag the
-                                // markup entry. The same values are used for the correspondence
-                                // address alert below.
-                                loControlNonKYC.Add(new CONTROLVALUECOLLECTION { CONTROLNAME = "CNONKYCOMMENT", CONTROLVALUE = alertmessage, CCLICODE = loResult[0].CClientCode, CCLIUCCDETAILS = "2" });
-                                LDNotification.SendNotification sendNotification = new LDNotification.SendNotification();
-                                // Item1 and Item2 of the returned pair become the core markup and
-                                // the detail markup of the alert row.
-                                var result = LDNotification.SendNotification.AlertMessageMarkup(loControlNonKYC, string.Empty, map);
-                                var tblLDM_ALERTSTABLE_DETAILSSC = new tblLDM_ALERTSTABLE_DETAILSSC
-                                {
-                                    clicode = loResult[0].CClientCode,
-                                    cbranchcode = string.Empty,
-                                    alertref = ConstantAlertCode.ClientAddressProofChanged,
-                                    alertrefDesc = ConstantAlertCode.ClientAddressProofChanged_AlertMessage.Replace("<<KeyA>>", string.Empty),
-                                    SUBALERTREF = string.Empty,
-                                    SUBALERTREFDESC = string.Empty,
-                                    REGCOREMARKUP = result.Item1,
-                                    DETAILMARKUP = result.Item2,
-                                    LDATE = CommonConstant.CurrentLoginInfo.LOGINDATE,
-                                    CUSERID = CommonConstant.CurrentLoginInfo.CUSERID,
-                                    CPROCESSSTATUS = "N",
-                                    CHOUTCHARGES = string.Empty,
-                                    CHOUTCHARGESNARRATION = string.Empty,
-                                    COURIERSTATUSCODE = string.Empty
-                                };
-
-                                // The alert row is inserted through the same error-handling
-                                // wrapper that loaded the client, before both are disposed at the
-                                // end of the using blocks.
-                                flow.GenericInsertAlertStatus(tblLDM_ALERTSTABLE_DETAILSSC);
-                                }
-                            }
-                        }
-                    }
-                });
             }
             catch (Exception ex)
             {
@@ -129,9 +67,8 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         }
 
         /// <summary>
-        /// Same flow as the main address proof handler, but it raises the correspondence address
-        /// proof alert code and uses its own message wording. Keep both handlers in step when the
-        /// alert row layout changes.
+        /// Same flow as the main address proof handler, for the correspondence address proofs (its
+        /// alert, too, is another version's and not written here).
         /// </summary>
         private void cboCorraddproof_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
@@ -150,54 +87,6 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     }
                 }
 
-                this.Dispatcher.BeginInvoke((Action)delegate()
-                {
-
-                    using (var mstSrv = ServiceFactory.CreateMasterClient())
-                    {
-                        using (var flow = new FlowErrorHandler(mstSrv))
-                        {
-
-                            string alertmessage = "";
-                            List<Model.getClientDetailsSC> loResult;
-                            // The client is reloaded by the code in the code box at the time the
-                            // queued delegate runs.
-                            if (DeCompressor.Execute<List<Model.getClientDetailsSC>>(flow.getClientDetails(new Model.getClientDetailsSC { CClientCode = this.txtcode.Text }), out loResult, false, "/LDCommon/", string.Empty))
-                            {
-                                if (loResult.Count > 0)
-                                {
-                                    alertmessage = "Updated Client Corresponding Address Proof for " + loResult[0].CClientCode + ". Selected address proof is" + CodeMaster;
-
-                                    List<CONTROLVALUECOLLECTION> loControlNonKYC = new List<CONTROLVALUECOLLECTION>();
-                                    loControlNonKYC.Add(new CONTROLVALUECOLLECTION { CONTROLNAME = "CNONKYCOMMENT", CONTROLVALUE = alertmessage, CCLICODE = loResult[0].CClientCode, CCLIUCCDETAILS = "2" });
-                                    LDNotification.SendNotification sendNotification = new LDNotification.SendNotification();
-                                    var result = LDNotification.SendNotification.AlertMessageMarkup(loControlNonKYC, string.Empty, map);
-                                    var tblLDM_ALERTSTABLE_DETAILSSC = new tblLDM_ALERTSTABLE_DETAILSSC
-                                    {
-                                        clicode = loResult[0].CClientCode,
-                                        cbranchcode = string.Empty,
-                                        alertref = ConstantAlertCode.ClientCorrAddressProofChanged,
-                                        alertrefDesc = ConstantAlertCode.ClientCorrAddressProofChanged_AlertMessage.Replace("<<KeyA>>", string.Empty),
-                                        SUBALERTREF = string.Empty,
-                                        SUBALERTREFDESC = string.Empty,
-                                        REGCOREMARKUP = result.Item1,
-                                        DETAILMARKUP = result.Item2,
-                                        LDATE = CommonConstant.CurrentLoginInfo.LOGINDATE,
-                                        CUSERID = CommonConstant.CurrentLoginInfo.CUSERID,
-                                        CPROCESSSTATUS = "N",
-                                        CHOUTCHARGES = string.Empty,
-                                        CHOUTCHARGESNARRATION = string.Empty,
-                                        COURIERSTATUSCODE = string.Empty
-                                    };
-
-                                    // One alert row is inserted per selection change on this list
-                                    // as well.
-                                    flow.GenericInsertAlertStatus(tblLDM_ALERTSTABLE_DETAILSSC);
-                                }
-                            }
-                        }
-                    }
-                });
             }
             catch (Exception ex)
             {

@@ -466,6 +466,71 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 FetchingRecord(null, txtClientcode.Text);
             }
         }
+
+        // Written from the callers (no piece holds the record fetch), as the sibling split-details screens fetch:
+        // GetUccDetails for the client (or the record number), the reply filled through FillText.
+        public void FetchingRecord(int? nRecordNo, string cclientcode)
+        {
+            try
+            {
+                IsLoading = true;
+                loWebSrv = ServiceFactory.CreateMasterClient();
+                loWebSrv.GetUccDetailsCompleted += new EventHandler<MasterProxy.GetUccDetailsCompletedEventArgs>(loWebSrv_GetUccDetailsCompleted);
+                loWebSrv.GetUccDetailsAsync(nRecordNo, false, cclientcode, null);
+            }
+            catch (Exception ex)
+            {
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+            }
+        }
+
+        private void loWebSrv_GetUccDetailsCompleted(object sender, MasterProxy.GetUccDetailsCompletedEventArgs e)
+        {
+            try
+            {
+                loWebSrv.GetUccDetailsCompleted -= loWebSrv_GetUccDetailsCompleted;
+                List<ListContainer> lcUcc = null;
+                IsLoading = false;
+                if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out lcUcc, true, "", ""))
+                {
+                    if (lcUcc.Count > 0)
+                    {
+                        FillText(lcUcc);
+                        var GetClientUccDetails = DeCompressor.Execute<List<getcliuccdetails>>(lcUcc[0].ListItem, "");
+                        if (GetClientUccDetails != null && GetClientUccDetails.Count > 0)
+                        {
+                            ln_RecNo = GetClientUccDetails.FirstOrDefault().NROWNUMBER;
+                            myPager._CurrRec = ln_RecNo.Value;
+                            myPager.TxtTop.Text = Convert.ToString(ln_RecNo);
+                        }
+                    }
+                    else if (loClientCodeCheck)
+                        MessageHelper.Show("Client Code not Found ", "Message Box", txtClientcode);
+                }
+            }
+            catch (Exception ex)
+            {
+                IsLoading = false;
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+            }
+        }
+
+        private void loWebSrv_GetUccDetailsCompleted1(object sender, MasterProxy.GetUccDetailsCompletedEventArgs e)
+        {
+            try
+            {
+                loWebSrv.GetUccDetailsCompleted -= loWebSrv_GetUccDetailsCompleted1;
+                List<ListContainer> lcUcc = null;
+                IsLoading = false;
+                if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out lcUcc, true, "", ""))
+                    Helper.RoleButton(crud, e.RoleButton);
+            }
+            catch (Exception ex)
+            {
+                IsLoading = false;
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+            }
+        }
         #endregion
 
         private void txtClientcode_LostFocus(object sender, RoutedEventArgs e)
