@@ -411,7 +411,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                 // for the chosen settlement.
                 if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, e.Error, out mContainer))
                 {
-                    _listDelSharesDtls = DeCompressor.Execute(mContainer[0].ListItem, "");
+                    _listDelSharesDtls = DeCompressor.Execute<List<Model.NotionalProfitLossDerEntity>>(mContainer[0].ListItem, "");
                     txtReceivedfrm.IsEnabled = true;
                     txtReceivedfrm.Focus();
                     // Once details are loaded, the date, settlement and share date are locked so

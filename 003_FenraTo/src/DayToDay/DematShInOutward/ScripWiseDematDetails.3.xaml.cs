@@ -453,10 +453,10 @@ namespace FenraTo.DayToDay.DematShInOutward {
 
 
 			if (passngfrom == "Scripfrom") {
-				// In the receive path, a row whose DelQty is positive or has no value is rejected.
+				// In the receive path, a row whose DelQty is positive is rejected.
 				// Only zero or a negative quantity passes, so the sign of DelQty decides whether a
 				// row counts as a receipt.
-				if (!clcomplistDelSharesDtls[0].DelQty.HasValue || clcomplistDelSharesDtls[0].DelQty > 0) {
+				if (clcomplistDelSharesDtls[0].DelQty > 0) {
 					CheckingClCd = string.Empty;
 					MessageHelper.Show("Delivery is to be given to the Scrip", "Wrong Markup problem", this.txtReceivedfrm);
 					orreturn = "error";
@@ -466,7 +466,7 @@ namespace FenraTo.DayToDay.DematShInOutward {
 			if (passngfrom == "gridfrom") {
 				// In the grid path the sign test is reversed: zero or a positive DelQty passes. A
 				// DelQty of 0 is therefore accepted by both the "Scripfrom" and "gridfrom" checks.
-				if (!clcomplistDelSharesDtls[0].DelQty.HasValue || clcomplistDelSharesDtls[0].DelQty < 0) {
+				if (clcomplistDelSharesDtls[0].DelQty < 0) {
 					CheckingClCd = string.Empty;
 					MessageHelper.Show("Delivery is to be received from the Scrip", "Wrong Markup problem", gridAllocateDetails, gridAllocateDetails.Columns["CCLIENTCODE"]);
 					orreturn = "error";

@@ -149,8 +149,9 @@ namespace FenraTo.DayToDay.DematShInOutward
 
                                    if (results.Error == null)
                                    {
+                                       List<CLDetMasterSC> lcRows = ClientRows(results.Result);
 
-                                       if (results.Result.Count > 0)
+                                       if (lcRows.Count > 0)
                                        {
                                            string chkvalidationErrors;
                                            // Any index other than 0 in cmbaccntselctn leaves the
@@ -161,7 +162,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                CheckingClCd = clcode;
                                                if (calledfrom == "grid")
                                                {
-                                                   listallocategrid[gridrowhandle].CCLIENTNAME = results.Result[0].CName2;
+                                                   listallocategrid[gridrowhandle].CCLIENTNAME = lcRows[0].Clientname;
                                                    // The grid row's position is checked after its
                                                    // client name is set. Even when the position check
                                                    // fails, the branch, product and DP unlock below
@@ -173,14 +174,14 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                        {
                                                            // DelQty and DelAmt are copied from the first
                                                            // matching position only.
-                                                           listallocategrid[gridrowhandle].DelQty = gridcomplistDelSharesDtls[0].DelQty;
+                                                           listallocategrid[gridrowhandle].DelQty = gridcomplistDelSharesDtls[0].DelQty.ToString();
                                                            listallocategrid[gridrowhandle].DelAmt = gridcomplistDelSharesDtls[0].DelAmt;
                                                        }
                                                        else { listallocategrid[gridrowhandle].DelQty = listallocategrid[gridrowhandle].DelAmt = null; }
                                                    }
                                                    else { listallocategrid[gridrowhandle].DelQty = listallocategrid[gridrowhandle].DelAmt = null; }
 
-                                                   listgridclients = new List<CLDetMasterSC>(results.Result);
+                                                   listgridclients = new List<CLDetMasterSC>(lcRows);
                                                    listallocategrid[gridrowhandle].CBrCd = listgridclients[0].BrCd;
                                                    listallocategrid[gridrowhandle].NProdCd = listgridclients[0].ProdCd;
                                                    // The DP code column opens only when no
@@ -202,12 +203,12 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                    {
                                                        if (clcomplistDelSharesDtls.Count > 0)
                                                        {
-                                                           param.CName2 = results.Result[0].CName2;
-                                                           param.DPCode = results.Result[0].DPCode;
-                                                           param.DPID = results.Result[0].DPID;
-                                                           param.BrCd = results.Result[0].BrCd;
+                                                           param.CName2 = lcRows[0].Clientname;
+                                                           param.DPCode = lcRows[0].DPCode;
+                                                           param.DPID = lcRows[0].DPID;
+                                                           param.BrCd = lcRows[0].BrCd;
 
-                                                           param.ProdCd = results.Result[0].ProdCd;
+                                                           param.ProdCd = lcRows[0].ProdCd;
                                                        }
                                                        else { param.CName2 = param.DPCode = param.DPID = param.BrCd = null; param.ProdCd = null; }
                                                    }
@@ -269,9 +270,10 @@ namespace FenraTo.DayToDay.DematShInOutward
                         {
                             if (results.Error == null)
                             {
+                                List<CLDetMasterSC> lcRows = ClientRows(results.Result);
                                 checkingdirectcl = string.Empty;
 
-                                if (results.Result.Count > 0)
+                                if (lcRows.Count > 0)
                                 {
                                     if (cmbaccntselctn.SelectedIndex == 0)
                                     {
@@ -286,15 +288,16 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                 CheckingClCd = string.Empty;
                                                 if (results1.Error == null)
                                                 {
-                                                    if (results1.Result.Count > 0)
+                                                    List<CLDetMasterSC> lcRows1 = ClientRows(results1.Result);
+                                                    if (lcRows1.Count > 0)
                                                     {
                                                         // The row is read at completion time through
                                                         // FocusedRowHandle, unlike ClientvalidFun, which
                                                         // captures it beforehand.
-                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDCCODE = results1.Result[0].DPCode;
-                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDCNAME = results1.Result[0].CName2;
-                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CBrCd = results1.Result[0].BrCd;
-                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].NProdCd = results1.Result[0].ProdCd;
+                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDCCODE = lcRows1[0].DPCode;
+                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDCNAME = lcRows1[0].Clientname;
+                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CBrCd = lcRows1[0].BrCd;
+                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].NProdCd = lcRows1[0].ProdCd;
                                                         gDpCode.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                                                         gDpCode.AllowFocus = true;
                                                     }
@@ -320,11 +323,11 @@ namespace FenraTo.DayToDay.DematShInOutward
                                         IsLoading = true;
                                         // The master code returned for the direct client is looked
                                         // up as a client code in its own right.
-                                        _ClientProxy.getClientSearchbyClientCodeAsync(results.Result[0].DPCode.ToString(), "", null);
+                                        _ClientProxy.getClientSearchbyClientCodeAsync(lcRows[0].DPCode.ToString(), "", null);
                                     }
                                     else if (cmbaccntselctn.SelectedIndex == 1)
                                     {
-                                        param.CName2 = results.Result[0].CName2;
+                                        param.CName2 = lcRows[0].Clientname;
                                     }
                                 }
                                 else

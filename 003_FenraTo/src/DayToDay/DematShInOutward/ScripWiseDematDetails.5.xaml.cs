@@ -300,11 +300,12 @@ namespace FenraTo.DayToDay.DematShInOutward
 
                                     if (e1.Error == null)
                                     {
+                                        List<CLDetMasterSC> lcRows = ClientRows(e1.Result);
                                         #region Map CDPCode adn CDPId
-                                        lcdpcode = e1.Result.First().DpCode;
-                                        lcDpid = e1.Result.First().DpId;
+                                        lcdpcode = lcRows.First().DPCode;
+                                        lcDpid = lcRows.First().DPID;
                                         #endregion
-                                        lcFlag = e1.Result.First().Flag;
+                                        lcFlag = lcRows.First().CFLAG;
 
                                         // A row qualifies for auto-filled DP details only when the
                                         // client flag is "P" and either the selected exchange or

@@ -69,6 +69,37 @@ namespace FenraTo.DayToDay.DematShInOutward
         List<Model.NotionalProfitLossDerEntity> gridcomplistDelSharesDtls = new List<Model.NotionalProfitLossDerEntity>();
         string checkingdirectcl = string.Empty;
         string changecombo = string.Empty;
+        List<Model.CLDetMasterSC> _clSearchData = new List<Model.CLDetMasterSC>();
+
+        // The client rows of a client search reply (an empty list when it holds none).
+        List<Model.CLDetMasterSC> ClientRows(Model.clsZipFile vResult)
+        {
+            List<Model.ListContainer> lcContainer;
+            if (vResult == null || !DeCompressor.Execute(vResult, out lcContainer) || lcContainer.Count == 0)
+                return new List<Model.CLDetMasterSC>();
+            return DeCompressor.Execute<List<Model.CLDetMasterSC>>(lcContainer[0].ListItem);
+        }
+
+        // DP editors of the grid's DP group and DP id columns, listing the row client's DP accounts.
+        BaseEditSettings updategrdDpName(List<Model.CLDetMasterSC> list, Model.modScripWiseDematDetails row)
+        {
+            return new ComboBoxEditSettings { ItemsSource = list, DisplayMember = "DPCode", ValueMember = "DPCode" };
+        }
+
+        BaseEditSettings updateNSLDpName(List<Model.CLDetMasterSC> list, Model.modScripWiseDematDetails row)
+        {
+            return new ComboBoxEditSettings { ItemsSource = list, DisplayMember = "DPCode", ValueMember = "DPCode" };
+        }
+
+        BaseEditSettings updategrdDpId(List<Model.CLDetMasterSC> list, Model.modScripWiseDematDetails row)
+        {
+            return new ComboBoxEditSettings { ItemsSource = list, DisplayMember = "DPID", ValueMember = "DPID" };
+        }
+
+        BaseEditSettings updateNsldgrdDpid(List<Model.CLDetMasterSC> list, Model.modScripWiseDematDetails row)
+        {
+            return new ComboBoxEditSettings { ItemsSource = list, DisplayMember = "DPID", ValueMember = "DPID" };
+        }
 
         public ScripWiseDematDetails()
         {
@@ -149,6 +180,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                             this.IsLoading = false;
                             if (!e2.Cancelled)
                             {
+                                    List<Model.CLDetMasterSC> lcRows = ClientRows(e2.Result);
                                     string table = field;
 
                                     switch (table)
@@ -159,15 +191,15 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                 // only when its flag is "Y", otherwise the user is
                                                 // told the client is unauthorised and no fields
                                                 // change.
-                                                if (e2.Result != null && e2.Result.Count == 1)
+                                                if (lcRows.Count == 1)
                                                 {
-                                                    if (e2.Result[0].CFLAG == "Y")
+                                                    if (lcRows[0].CFLAG == "Y")
                                                     {
-                                                        NewValue.CCLIENTCODE = e2.Result[0].OLDCD;
-                                                        NewValue.CCLIENTNAME = e2.Result[0].CLTNAME;
+                                                        NewValue.CCLIENTCODE = lcRows[0].OLDCD;
+                                                        NewValue.CCLIENTNAME = lcRows[0].CLTNAME;
                                                         gridAllocateDetails.RefreshData();
                                                     }
-                                                    else { MessageHelper.Show("Client code is unauthorised", validation: ErrorWindow.Result.Cancel); break; }
+                                                    else { MessageHelper.Show("Client code is unauthorised"); break; }
 
                                                     break;
                                                 }
@@ -180,7 +212,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                     w => w.CLTNAME == NewValue.CCLIENTNAME && w.EXCMTCD == param.ExchType && w.CFLAG == "Y").ToList();
                                                 if (listgridclients.Count == 0)
                                                 {
-                                                    MessageHelper.Show("Client Details not found", validation: ErrorWindow.Result.Cancel);
+                                                    MessageHelper.Show("Client Details not found");
                                                     gridAllocateDetails.RefreshData();
                                                     break;
                                                 }
@@ -197,7 +229,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                 // Only entries for the row's own client code are
                                                 // kept, so the depository choices offered belong to
                                                 // that client.
-                                                var list = e2.Result.Where(D => D.CCLIENTCODE == NewValue.CCLIENTCODE).ToList();
+                                                var list = lcRows.Where(D => D.Clientcode == NewValue.CCLIENTCODE).ToList();
                                                 if (list.Count() == 0)
                                                 {
 
@@ -212,11 +244,10 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                     // method's own re-subscription runs.
                                                     return;
                                                     }
-                                                // Outward deliveries and other deliveries build the
-                                                // DP group editor from different helpers; the choice
-                                                // rests only on ChkDlvry being exactly "Out".
-                                                if (param.ChkDlvry == "Out") gridAllocateDetails.Grid.Columns["CDPGROUPNAME"].EditSettings = updategrdDpName(list, NewValue);
-                                                else gridAllocateDetails.Grid.Columns["CDPGROUPNAME"].EditSettings = updateNSLDpName(list, NewValue);
+                                                // Check-delivery mode and the other modes build the
+                                                // DP group editor from different helpers.
+                                                if (param.ChkDlvry) gridAllocateDetails.Columns["CDPGROUPNAME"].EditSettings = updategrdDpName(list, NewValue);
+                                                else gridAllocateDetails.Columns["CDPGROUPNAME"].EditSettings = updateNSLDpName(list, NewValue);
                                                 break;
                                             }
                                         case "CDPID":
@@ -225,7 +256,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                 string chkdpidoldcd = NewValue.GroupDpId;
                                                 string chkdpcdlldcddnld = NewValue.GroupDpCode;
                                                 string chkdpidoldcdnld = NewValue.GroupDpId;
-                                                var list = e2.Result.Where(D => D.CCLIENTCODE == NewValue.CCLIENTCODE).ToList();
+                                                var list = lcRows.Where(D => D.Clientcode == NewValue.CCLIENTCODE).ToList();
                                                 if (list.Count() == 0)
                                                 {
 
@@ -239,8 +270,8 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                     // it.
                                                     return;
                                                 }
-                                                if (param.ChkDlvry == "Out") gridAllocateDetails.Grid.Columns["CDPID"].EditSettings = updategrdDpId(list, NewValue);
-                                                else gridAllocateDetails.Grid.Columns["CDPID"].EditSettings = updateNsldgrdDpid(list, NewValue);
+                                                if (param.ChkDlvry) gridAllocateDetails.Columns["CDPID"].EditSettings = updategrdDpId(list, NewValue);
+                                                else gridAllocateDetails.Columns["CDPID"].EditSettings = updateNsldgrdDpid(list, NewValue);
                                                 break;
                                             }
 
