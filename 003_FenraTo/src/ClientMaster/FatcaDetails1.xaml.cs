@@ -45,7 +45,7 @@ namespace FenraTo.ClientMaster
             }
         }
 
-        private App app = (App)Application.Current;
+        private FenraTo.App app = (FenraTo.App)Application.Current;
         MasterServiceClient _MasterProxy = null;
         private StaticCollection _static = new StaticCollection();
         List<getCityStateLookupSC> _cityper = new List<getCityStateLookupSC>();

@@ -55,7 +55,7 @@ namespace FenraTo.ClientMasterInst
 
         #region Local variables
 
-        private App app = (App)Application.Current;
+        private FenraTo.App app = (FenraTo.App)Application.Current;
         private MasterServiceClient _MasterProxy = null;
         private List<ContractParameterSC> loinstparam = null;
         private ComboBoxEditSettings locmbflag = new ComboBoxEditSettings();

@@ -32,7 +32,7 @@ namespace FenraTo.SystemSupport
         MasterProxy.MasterServiceClient _proxymaster = null;
         private List<Model.ListContainer> mContainer = new List<Model.ListContainer>();
 
-        App app = (App)System.Windows.Application.Current;
+        FenraTo.App app = (FenraTo.App)System.Windows.Application.Current;
         ReportDataProxy.MyServiceClient _ReportData = null;
         CustomControl.DuplexExportStatus FinStatmnt = new CustomControl.DuplexExportStatus();
         CustomControl.DuplexExportStatus DuplexForm10DB = new CustomControl.DuplexExportStatus();
