@@ -1055,15 +1055,15 @@ namespace FenraTo.Master.GeneralMaster
                         // service instead.
                         if (ccboOutputdevice.SelectedIndex == 0)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 1, ccboOutputdevice,true);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintFactory.ePrintMode.PrintDirect, ccboOutputdevice,true);
                         }
                         else if (ccboOutputdevice.SelectedIndex == 1)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 2, ccboOutputdevice,true);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintFactory.ePrintMode.DosFile, ccboOutputdevice,true);
                         }
                         else if (ccboOutputdevice.SelectedIndex == 3)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 4, ccboOutputdevice,true);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)PrintFactory.ePrintMode.DosPreview, ccboOutputdevice,true);
                         }
                     }
                 }

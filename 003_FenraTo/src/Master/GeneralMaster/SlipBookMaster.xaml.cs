@@ -699,17 +699,17 @@ namespace FenraTo.Master.GeneralMaster
                     {
                         if (ccboOutputdevice.SelectedIndex == 0)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 1, ccboOutputdevice);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, PrintFactory.PrintType.PrintDialog, ccboOutputdevice);
                             return;
                         }
                         if (ccboOutputdevice.SelectedIndex == 1)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 2, ccboOutputdevice);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, PrintFactory.PrintType.FileSave, ccboOutputdevice);
                             return;
                         }
                         if (ccboOutputdevice.SelectedIndex == 3)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 4, ccboOutputdevice);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, PrintFactory.PrintType.DotMatrix, ccboOutputdevice);
                             return;
                         }
                     }
