@@ -67,7 +67,7 @@ namespace AppControls
 
         /// <summary>
         /// Builds a relative pack URI from GetImageSourceFormat, so the image must sit under Images
-        /// in the images assembly.
+        /// in this assembly.
         /// </summary>
         public static ImageSource GetImageSource(string vImage)
         {
@@ -83,7 +83,7 @@ namespace AppControls
         }
 
         /// <summary>
-        /// Example: "save.png" gives "/ImagesAssembly;component/Images/save.png".
+        /// Example: "save.png" gives "/AppControls;component/Images/save.png".
         /// </summary>
         public static string GetImageSourceFormat(string vImage)
         {
@@ -96,7 +96,7 @@ namespace AppControls
         {
             get
             {
-                return "ImagesAssembly";
+                return "AppControls";
             }
         }
 

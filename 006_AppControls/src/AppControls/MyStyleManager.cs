@@ -25,7 +25,7 @@ namespace AppControls
         /// </summary>
         public static void AddSpaceScrollBar(GridControl vGridControl)
         {
-            System.Windows.ResourceDictionary vDic = new System.Windows.ResourceDictionary { Source = new System.Uri($"MyScrollViewer.xaml", UriKind.Relative) };
+            System.Windows.ResourceDictionary vDic = new System.Windows.ResourceDictionary { Source = new System.Uri($"/AppControls;component/MyScrollViewer.xaml", UriKind.Relative) };
             vGridControl.Resources.MergedDictionaries.Clear();
             vGridControl.Resources.MergedDictionaries.Add(vDic);
         }

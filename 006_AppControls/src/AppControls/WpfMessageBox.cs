@@ -182,9 +182,9 @@ namespace AppControls
 
         private void SetImageUri(string type)
         {
-            // "Warning" becomes "AppControls/Images/Warning.png". Question uses the file name
+            // "Warning" becomes "/AppControls;component/Images/Warning.png". Question uses the file name
             // "Questioning".
-            var uriString = string.Format(@"AppControls/Images/" + @"{0}.png", type);
+            var uriString = string.Format(@"/AppControls;component/Images/" + @"{0}.png", type);
 
             var iconUri = new Uri(uriString, UriKind.RelativeOrAbsolute);
 
