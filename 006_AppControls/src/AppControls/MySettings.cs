@@ -111,8 +111,8 @@ namespace AppControls
         {
             MySettings.CallingAssembly = CallingAssembly;
 
-            ResourceDictionary dic2 = MyExtendedMethods.LoadResource("FormWizardPage");
-            ResourceDictionary dic3 = MyExtendedMethods.LoadResource("DockingWindows");
+            ResourceDictionary dic2 = MyExtendedMethods.LoadResource("FormWizardPage.xaml");
+            ResourceDictionary dic3 = MyExtendedMethods.LoadResource("DockingWindows.xaml");
             SetShortcuts();
 
         }
