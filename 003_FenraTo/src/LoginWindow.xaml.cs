@@ -68,14 +68,14 @@ namespace FenraTo
 
         private void Login()
         {
-            if (string.IsNullOrWhiteSpace(LoginBox.Txt_UserName.Text) || string.IsNullOrWhiteSpace(LoginBox.Txt_Password.Text))
+            if (string.IsNullOrWhiteSpace(LoginBox.Txt_UserName.Text) || string.IsNullOrWhiteSpace(LoginBox.Txt_Password.Password))
             {
                 MyMessageHelper.ShowMessage("Enter User Name and Password.", null);
                 return;
             }
             // The Identity header of every request carries these.
             app.gcUserid = CurrentUser.Userid = LoginBox.Txt_UserName.Text.Trim();
-            app.gcUserPass = CurrentUser.UserPassword = LoginBox.Txt_Password.Text;
+            app.gcUserPass = CurrentUser.UserPassword = LoginBox.Txt_Password.Password;
             LoginBox.LoginWindowState(LoginControl.LoginState.Loading);
 
             mClient = ServiceFactory.CreateAddonServiceClient();
@@ -175,6 +175,9 @@ namespace FenraTo
             app.gcFirmnumber = CurrentCompany.Firmnumber = Convert.ToString(loRow["FirmNumber"]);
             app.gcTelnofen = CurrentCompany.Telnofen = Convert.ToString(loRow["TelnoFen"]);
             app.gcFinancialYear = CurrentCompany.FinancialYear = Convert.ToString(loRow["FinancialYear"]);
+            // The year reads "2011-2012"; its dates are written day first, as the screens parse them.
+            app.gcStartdate = app.gcGlobalStartdate = CurrentCompany.Startdate = CurrentCompany.GlobalStartdate = "01/04/" + CurrentCompany.FinancialYear.Substring(0, 4);
+            app.gcEnddate = app.gcGlobalEnddate = CurrentCompany.Enddate = CurrentCompany.GlobalEnddate = "31/03/" + CurrentCompany.FinancialYear.Substring(5, 4);
             app.gcDataString = CurrentUser.DataString = Convert.ToString(loRow["DataString"]);
             app.DBId = Convert.ToString(loRow["DBId"]);
             app.lcLicVal = Convert.ToString(loRow["lcLicVal"]);
@@ -210,7 +213,7 @@ namespace FenraTo
         void LoginBox_LogoutComplete(object sender, EventArgs e)
         {
             WelcomeBox.Visibility = Visibility.Collapsed;
-            LoginBox.Txt_Password.Text = string.Empty;
+            LoginBox.Txt_Password.Password = string.Empty;
         }
 
         void frgtPswd_ForgetPasswordProceed_Click(object sender, EventArgs e)

@@ -556,8 +556,8 @@ namespace FenraTo.AddonProxy
 
         #region "GetFirmDetails"
         /// <summary>
-        /// Fetches firm details. Many out values are read, but only mResult is placed in the
-        /// completion args; the rest stay local to this worker.
+        /// Fetches firm details and hands the completion args every returned value, in the order
+        /// GetFirmDetailsCompletedEventArgs reads them.
         /// </summary>
         public void GetFirmDetailsAsync(object userState = null)
         {
@@ -608,7 +608,7 @@ namespace FenraTo.AddonProxy
                     // The handler is read again on the UI thread, so a subscription removed before
                     // this runs is not called.
                     if (GetFirmDetailsCompleted != null)
-                        GetFirmDetailsCompleted(this, new GetFirmDetailsCompletedEventArgs(new object[] { mResult }, _Exception, false, userState));
+                        GetFirmDetailsCompleted(this, new GetFirmDetailsCompletedEventArgs(new object[] { mResult, p_Error, p_DllVersion, ReportURI, ChatURI, tcBrokerName, RegAdd1, RegAdd2, RegAdd3, CorrAdd1, CorrAdd2, CorrAdd3, DuplexEnable, MultiLogin, NetTCPPort }, _Exception, false, userState));
                 });
             };
             vWorker.RunWorkerAsync();
