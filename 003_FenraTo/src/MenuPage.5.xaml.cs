@@ -513,6 +513,7 @@ namespace FenraTo
             if (MySettings == null)
             {
                 MySettings = new MyStyleSettings();
+                MySettings.BeforeContainerType += MySettings_BeforeContainerType;
                 tabMySettings.ControlPane = MySettings;
             }
         }
