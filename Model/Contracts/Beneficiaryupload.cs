@@ -44,11 +44,3 @@ namespace Model
         public string cTempTable { get; set; }
     }
 }
-
-namespace Model
-{
-    [DataContract]
-    public class BeneficiaryUpload
-    {
-    }
-}

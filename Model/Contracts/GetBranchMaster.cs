@@ -268,13 +268,3 @@ namespace Model
         }
     }
 }
-
-namespace Model
-{
-    [DataContract]
-    public class getBranchmaster
-    {
-        [DataMember]
-        public string TWAREHOUSE { get; set; }
-    }
-}

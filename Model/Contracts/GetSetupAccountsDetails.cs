@@ -44,11 +44,3 @@ namespace Model
         public string DEFAULTMODE { get; set; }
     }
 }
-
-namespace Model
-{
-    [DataContract]
-    public class getSetupAccountsDetails
-    {
-    }
-}
