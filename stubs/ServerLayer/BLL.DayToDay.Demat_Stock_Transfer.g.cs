@@ -1,5 +1,5 @@
-// Stand-in, not the server: written by stubs/ServerLayer/make_stand_in.py from the clients' two-tier
-// call sites. The server's business layer is not part of this repository and is not rebuilt; every
+// Stand-in of the server's business layer, written from the clients' two-tier call sites; not the
+// server. The server's business layer is not part of this repository and is not rebuilt; every
 // member throws NotSupportedException.
 using System;
 using System.Collections.Generic;
